@@ -1,0 +1,26 @@
+Namespace CustomControls
+Partial Class DateTimePickerRangeCustom
+
+#Region " Windows Form Designer generated code "
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'DateTimePickerRange
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.Name = "DateTimePickerRange"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+        ShowUseBanner = False
+
+    End Sub
+
+#End Region
+
+End Class
+
+End Namespace

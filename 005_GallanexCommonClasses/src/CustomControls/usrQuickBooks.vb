@@ -1,0 +1,5 @@
+Namespace CustomControls
+Public Class usrQuickBooks
+
+End Class
+End Namespace

@@ -1,0 +1,137 @@
+Imports Act.Framework
+Imports Act.Framework.Database
+Imports Gallanex.Common.DocEngine
+Imports System.ComponentModel
+Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
+Imports System
+
+
+Namespace CustomControls
+''' <summary>
+''' Plain control tied to a CRM field, with the same security, tooltip and enabled or visible flags
+''' as the other controls.
+''' </summary>
+<System.Drawing.ToolboxBitmap(GetType(Control))> _
+Public Class ControlGallanex
+    Inherits System.Windows.Forms.Control
+
+#Region " Binding Properties "
+
+    ''' <summary>
+    ''' Always WideString; _ACTFieldType is never read by this property.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property ACTFieldType() As FieldDataType
+        Get
+            Return FieldDataType.WideString
+        End Get
+    End Property
+
+    <Browsable(True), Category("ACT!"), Description("Set the ACT! field "), TypeConverter(GetType(ACTCustomTableFieldList))>
+    Public Property ACTField() As String
+        Get
+            Return _ACTField
+        End Get
+        Set(ByVal Value As String)
+            _ACTField = Value
+        End Set
+    End Property
+
+
+    <Browsable(True), Category("ACT!"), Description("The users and/or teams which have privileges to this feild"), Editor(GetType(_ComponentEditors.myFormPropertyEditor), GetType(System.Drawing.Design.UITypeEditor))>
+    Public Property ACTSecurity() As String
+        Get
+            Return _ACTSecurity
+        End Get
+        Set(ByVal Value As String)
+            _ACTSecurity = Value
+        End Set
+    End Property
+
+    <Browsable(False), Description("Is this Bindable ")>
+    Public Property ACTBindable() As Boolean
+        Get
+            Return _ACTBindable
+        End Get
+        Set(ByVal Value As Boolean)
+            _ACTBindable = Value
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Names "Text" as the bound property of this control.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property ACTPropertyName As Object
+        Get
+            Return "Text"
+        End Get
+    End Property
+
+
+    ''' <summary>
+    ''' Only BackColor and repaint change, not Enabled. Setting False needs a Parent, and setting
+    ''' True always restores White.
+    ''' </summary>
+    <Browsable(False)>
+    Public Property isEnabled() As Boolean
+        Get
+            Return Me._isEnabled
+        End Get
+        Set(ByVal value As Boolean)
+            Me._isEnabled = value
+            If Not value Then
+                Me.BackColor = Me.Parent.BackColor
+            Else
+                Me.BackColor = Color.White
+            End If
+            Me.Invalidate()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Stores the flag and repaints; Visible is left unchanged.
+    ''' </summary>
+    <Browsable(False)>
+    Public Property isVisible() As Boolean
+        Get
+            Return Me._isVisible
+        End Get
+        Set(ByVal value As Boolean)
+            Me._isVisible = value
+            Me.Invalidate()
+        End Set
+    End Property
+
+    <Browsable(True)>
+    <System.ComponentModel.Category("Custom")>
+    Public Property Tooltip() As String
+        Get
+            Return Me._tooltip
+        End Get
+        Set(ByVal value As String)
+            Me._tooltip = value
+            Me.Invalidate()
+        End Set
+    End Property
+
+#End Region 'Binding Properties
+
+    Public Sub New()
+        MyBase.New()
+
+    End Sub
+
+    Private _ACTField As String = String.Empty
+    Private _ACTBindable As Boolean = True
+    Private _isEnabled As Boolean = True
+    Private _isVisible As Boolean = True
+    Private _tooltip As String = String.Empty
+    Private _ACTisRemovable As Boolean = True
+    Private _ACTFieldType As FieldDataType
+    Private _ACTSecurity As String = String.Empty
+
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+''' <summary>
+''' Has no controls or members; only its caption is set.
+''' </summary>
+Public Class frmColorPicker
+
+End Class

@@ -1,0 +1,570 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class wzdDropdownCascade
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(wzdDropdownCascade))
+        Me.imgMenu = New System.Windows.Forms.ImageList(Me.components)
+        Me.XtraGridBlending1 = New DevExpress.XtraGrid.Blending.XtraGridBlending(Me.components)
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblSource = New System.Windows.Forms.Label()
+        Me.lbVisible = New DevExpress.XtraEditors.ImageListBoxControl()
+        Me.lbAvail = New DevExpress.XtraEditors.ImageListBoxControl()
+        Me.uiBtnMoveDown = New DevExpress.XtraEditors.DropDownButton()
+        Me.uiBtnMoveUp = New DevExpress.XtraEditors.DropDownButton()
+        Me.uiBtnRemove = New DevExpress.XtraEditors.DropDownButton()
+        Me.uiBtnAdd = New DevExpress.XtraEditors.DropDownButton()
+        Me.uiBtnIMprtExcel = New DevExpress.XtraEditors.DropDownButton()
+        Me.ButtonCancel = New System.Windows.Forms.Button()
+        Me.ButtonOK = New System.Windows.Forms.Button()
+        Me.TopRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.UiCommandManager1 = New Janus.Windows.UI.CommandBars.UICommandManager(Me.components)
+        Me.BottomRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.mnu_Filter = New Janus.Windows.UI.CommandBars.UICommand("mnu_Filter")
+        Me.mnu_Customize = New Janus.Windows.UI.CommandBars.UICommand("mnu_Customize")
+        Me.UiContextMenu1 = New Janus.Windows.UI.CommandBars.UIContextMenu()
+        Me.mnu_Filter2 = New Janus.Windows.UI.CommandBars.UICommand("mnu_Filter")
+        Me.mnu_Customize2 = New Janus.Windows.UI.CommandBars.UICommand("mnu_Customize")
+        Me.LeftRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.RightRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.uiBtnImportTable = New DevExpress.XtraEditors.DropDownButton()
+        Me.lblExcelFile = New System.Windows.Forms.Label()
+        Me.uiBtnEditExcel = New DevExpress.XtraEditors.DropDownButton()
+        Me.uiBtnCreate = New DevExpress.XtraEditors.DropDownButton()
+        Me.txtButtonText = New System.Windows.Forms.TextBox()
+        Me.lblButtonText = New System.Windows.Forms.Label()
+        Me.chkRunMath = New System.Windows.Forms.CheckBox()
+        Me.pnlBottonMaster.SuspendLayout()
+        CType(Me.lbVisible, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbAvail, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.UiCommandManager1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.UiContextMenu1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Controls.Add(Me.ButtonCancel)
+        Me.pnlBottonMaster.Controls.Add(Me.ButtonOK)
+        Me.pnlBottonMaster.Location = New System.Drawing.Point(0, 353)
+        Me.pnlBottonMaster.Size = New System.Drawing.Size(686, 65)
+        '
+        'imgMenu
+        '
+        Me.imgMenu.ImageStream = CType(resources.GetObject("imgMenu.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imgMenu.TransparentColor = System.Drawing.Color.Magenta
+        Me.imgMenu.Images.SetKeyName(0, "")
+        Me.imgMenu.Images.SetKeyName(1, "")
+        Me.imgMenu.Images.SetKeyName(2, "")
+        Me.imgMenu.Images.SetKeyName(3, "")
+        Me.imgMenu.Images.SetKeyName(4, "")
+        Me.imgMenu.Images.SetKeyName(5, "")
+        Me.imgMenu.Images.SetKeyName(6, "")
+        Me.imgMenu.Images.SetKeyName(7, "")
+        Me.imgMenu.Images.SetKeyName(8, "")
+        Me.imgMenu.Images.SetKeyName(9, "")
+        Me.imgMenu.Images.SetKeyName(10, "")
+        Me.imgMenu.Images.SetKeyName(11, "")
+        Me.imgMenu.Images.SetKeyName(12, "")
+        Me.imgMenu.Images.SetKeyName(13, "")
+        Me.imgMenu.Images.SetKeyName(14, "")
+        Me.imgMenu.Images.SetKeyName(15, "")
+        Me.imgMenu.Images.SetKeyName(16, "")
+        Me.imgMenu.Images.SetKeyName(17, "")
+        Me.imgMenu.Images.SetKeyName(18, "")
+        Me.imgMenu.Images.SetKeyName(19, "")
+        Me.imgMenu.Images.SetKeyName(20, "")
+        Me.imgMenu.Images.SetKeyName(21, "")
+        Me.imgMenu.Images.SetKeyName(22, "")
+        Me.imgMenu.Images.SetKeyName(23, "")
+        Me.imgMenu.Images.SetKeyName(24, "")
+        Me.imgMenu.Images.SetKeyName(25, "")
+        Me.imgMenu.Images.SetKeyName(26, "")
+        Me.imgMenu.Images.SetKeyName(27, "")
+        Me.imgMenu.Images.SetKeyName(28, "")
+        Me.imgMenu.Images.SetKeyName(29, "")
+        Me.imgMenu.Images.SetKeyName(30, "")
+        Me.imgMenu.Images.SetKeyName(31, "")
+        Me.imgMenu.Images.SetKeyName(32, "")
+        Me.imgMenu.Images.SetKeyName(33, "")
+        Me.imgMenu.Images.SetKeyName(34, "")
+        Me.imgMenu.Images.SetKeyName(35, "")
+        Me.imgMenu.Images.SetKeyName(36, "")
+        Me.imgMenu.Images.SetKeyName(37, "")
+        Me.imgMenu.Images.SetKeyName(38, "")
+        Me.imgMenu.Images.SetKeyName(39, "")
+        Me.imgMenu.Images.SetKeyName(40, "")
+        Me.imgMenu.Images.SetKeyName(41, "")
+        Me.imgMenu.Images.SetKeyName(42, "")
+        Me.imgMenu.Images.SetKeyName(43, "")
+        Me.imgMenu.Images.SetKeyName(44, "")
+        Me.imgMenu.Images.SetKeyName(45, "")
+        Me.imgMenu.Images.SetKeyName(46, "")
+        Me.imgMenu.Images.SetKeyName(47, "")
+        Me.imgMenu.Images.SetKeyName(48, "")
+        Me.imgMenu.Images.SetKeyName(49, "")
+        Me.imgMenu.Images.SetKeyName(50, "")
+        Me.imgMenu.Images.SetKeyName(51, "")
+        Me.imgMenu.Images.SetKeyName(52, "")
+        Me.imgMenu.Images.SetKeyName(53, "")
+        Me.imgMenu.Images.SetKeyName(54, "")
+        Me.imgMenu.Images.SetKeyName(55, "")
+        Me.imgMenu.Images.SetKeyName(56, "")
+        Me.imgMenu.Images.SetKeyName(57, "")
+        Me.imgMenu.Images.SetKeyName(58, "")
+        Me.imgMenu.Images.SetKeyName(59, "")
+        Me.imgMenu.Images.SetKeyName(60, "")
+        Me.imgMenu.Images.SetKeyName(61, "")
+        Me.imgMenu.Images.SetKeyName(62, "")
+        Me.imgMenu.Images.SetKeyName(63, "")
+        Me.imgMenu.Images.SetKeyName(64, "")
+        Me.imgMenu.Images.SetKeyName(65, "")
+        Me.imgMenu.Images.SetKeyName(66, "")
+        Me.imgMenu.Images.SetKeyName(67, "")
+        Me.imgMenu.Images.SetKeyName(68, "")
+        Me.imgMenu.Images.SetKeyName(69, "")
+        Me.imgMenu.Images.SetKeyName(70, "")
+        Me.imgMenu.Images.SetKeyName(71, "")
+        Me.imgMenu.Images.SetKeyName(72, "")
+        Me.imgMenu.Images.SetKeyName(73, "")
+        Me.imgMenu.Images.SetKeyName(74, "")
+        Me.imgMenu.Images.SetKeyName(75, "")
+        Me.imgMenu.Images.SetKeyName(76, "")
+        Me.imgMenu.Images.SetKeyName(77, "")
+        Me.imgMenu.Images.SetKeyName(78, "")
+        Me.imgMenu.Images.SetKeyName(79, "")
+        Me.imgMenu.Images.SetKeyName(80, "")
+        Me.imgMenu.Images.SetKeyName(81, "")
+        Me.imgMenu.Images.SetKeyName(82, "")
+        Me.imgMenu.Images.SetKeyName(83, "")
+        Me.imgMenu.Images.SetKeyName(84, "")
+        Me.imgMenu.Images.SetKeyName(85, "")
+        Me.imgMenu.Images.SetKeyName(86, "")
+        Me.imgMenu.Images.SetKeyName(87, "")
+        Me.imgMenu.Images.SetKeyName(88, "")
+        Me.imgMenu.Images.SetKeyName(89, "ACT_Opps_Dates.bmp")
+        Me.imgMenu.Images.SetKeyName(90, "")
+        Me.imgMenu.Images.SetKeyName(91, "")
+        Me.imgMenu.Images.SetKeyName(92, "")
+        Me.imgMenu.Images.SetKeyName(93, "")
+        Me.imgMenu.Images.SetKeyName(94, "")
+        Me.imgMenu.Images.SetKeyName(95, "")
+        Me.imgMenu.Images.SetKeyName(96, "")
+        Me.imgMenu.Images.SetKeyName(97, "")
+        Me.imgMenu.Images.SetKeyName(98, "")
+        Me.imgMenu.Images.SetKeyName(99, "")
+        Me.imgMenu.Images.SetKeyName(100, "")
+        Me.imgMenu.Images.SetKeyName(101, "")
+        Me.imgMenu.Images.SetKeyName(102, "")
+        Me.imgMenu.Images.SetKeyName(103, "")
+        Me.imgMenu.Images.SetKeyName(104, "")
+        Me.imgMenu.Images.SetKeyName(105, "")
+        Me.imgMenu.Images.SetKeyName(106, "")
+        Me.imgMenu.Images.SetKeyName(107, "")
+        Me.imgMenu.Images.SetKeyName(108, "")
+        Me.imgMenu.Images.SetKeyName(109, "Docked_Center.bmp")
+        Me.imgMenu.Images.SetKeyName(110, "Docked_Footer.bmp")
+        Me.imgMenu.Images.SetKeyName(111, "Docked_Left.bmp")
+        Me.imgMenu.Images.SetKeyName(112, "Docked_Right.bmp")
+        Me.imgMenu.Images.SetKeyName(113, "Docked_Top.bmp")
+        Me.imgMenu.Images.SetKeyName(114, "FilterSave.bmp")
+        Me.imgMenu.Images.SetKeyName(115, "FilterPanel.bmp")
+        Me.imgMenu.Images.SetKeyName(116, "ACT_Opportunity.bmp")
+        Me.imgMenu.Images.SetKeyName(117, "ACT_Opps_ProcessStage.bmp")
+        Me.imgMenu.Images.SetKeyName(118, "ACT_Opps_Probability.bmp")
+        Me.imgMenu.Images.SetKeyName(119, "ACT_Opps_Total.bmp")
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(412, 14)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(255, 16)
+        Me.Label1.TabIndex = 215
+        Me.Label1.Text = "Set the order of the cascading drop downs."
+        '
+        'lblSource
+        '
+        Me.lblSource.AutoSize = True
+        Me.lblSource.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblSource.Location = New System.Drawing.Point(13, 14)
+        Me.lblSource.Name = "lblSource"
+        Me.lblSource.Size = New System.Drawing.Size(60, 16)
+        Me.lblSource.TabIndex = 216
+        Me.lblSource.Text = "lblSource"
+        '
+        'lbVisible
+        '
+        Me.lbVisible.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.lbVisible.Location = New System.Drawing.Point(400, 37)
+        Me.lbVisible.Name = "lbVisible"
+        Me.lbVisible.Size = New System.Drawing.Size(271, 200)
+        Me.lbVisible.TabIndex = 208
+        '
+        'lbAvail
+        '
+        Me.lbAvail.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lbAvail.IncrementalSearch = True
+        Me.lbAvail.Location = New System.Drawing.Point(12, 37)
+        Me.lbAvail.Name = "lbAvail"
+        Me.lbAvail.Size = New System.Drawing.Size(270, 200)
+        Me.lbAvail.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.lbAvail.TabIndex = 207
+        '
+        'uiBtnMoveDown
+        '
+        Me.uiBtnMoveDown.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnMoveDown.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnMoveDown.Location = New System.Drawing.Point(298, 146)
+        Me.uiBtnMoveDown.Name = "uiBtnMoveDown"
+        Me.uiBtnMoveDown.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnMoveDown.Size = New System.Drawing.Size(86, 26)
+        Me.uiBtnMoveDown.TabIndex = 214
+        Me.uiBtnMoveDown.Text = "Move Down"
+        '
+        'uiBtnMoveUp
+        '
+        Me.uiBtnMoveUp.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnMoveUp.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnMoveUp.Location = New System.Drawing.Point(298, 114)
+        Me.uiBtnMoveUp.Name = "uiBtnMoveUp"
+        Me.uiBtnMoveUp.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnMoveUp.Size = New System.Drawing.Size(86, 26)
+        Me.uiBtnMoveUp.TabIndex = 213
+        Me.uiBtnMoveUp.Text = "Move Up"
+        '
+        'uiBtnRemove
+        '
+        Me.uiBtnRemove.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnRemove.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnRemove.Location = New System.Drawing.Point(298, 69)
+        Me.uiBtnRemove.Name = "uiBtnRemove"
+        Me.uiBtnRemove.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnRemove.Size = New System.Drawing.Size(86, 26)
+        Me.uiBtnRemove.TabIndex = 212
+        Me.uiBtnRemove.Text = "<- Remove"
+        '
+        'uiBtnAdd
+        '
+        Me.uiBtnAdd.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnAdd.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnAdd.Location = New System.Drawing.Point(298, 37)
+        Me.uiBtnAdd.Name = "uiBtnAdd"
+        Me.uiBtnAdd.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnAdd.Size = New System.Drawing.Size(86, 26)
+        Me.uiBtnAdd.TabIndex = 211
+        Me.uiBtnAdd.Text = "Add->"
+        '
+        'uiBtnIMprtExcel
+        '
+        Me.uiBtnIMprtExcel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnIMprtExcel.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnIMprtExcel.ImageOptions.ImageIndex = 88
+        Me.uiBtnIMprtExcel.ImageOptions.ImageList = Me.imgMenu
+        Me.uiBtnIMprtExcel.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnIMprtExcel.Location = New System.Drawing.Point(12, 286)
+        Me.uiBtnIMprtExcel.Name = "uiBtnIMprtExcel"
+        Me.uiBtnIMprtExcel.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnIMprtExcel.Size = New System.Drawing.Size(186, 36)
+        Me.uiBtnIMprtExcel.TabIndex = 215
+        Me.uiBtnIMprtExcel.Text = "Select an excel speadsheet"
+        '
+        'ButtonCancel
+        '
+        Me.ButtonCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ButtonCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ButtonCancel.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.ButtonCancel.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ButtonCancel.Location = New System.Drawing.Point(544, 17)
+        Me.ButtonCancel.Name = "ButtonCancel"
+        Me.ButtonCancel.Size = New System.Drawing.Size(130, 36)
+        Me.ButtonCancel.TabIndex = 14
+        Me.ButtonCancel.Text = "Cancel"
+        Me.ButtonCancel.UseVisualStyleBackColor = True
+        '
+        'ButtonOK
+        '
+        Me.ButtonOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ButtonOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.ButtonOK.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.ButtonOK.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ButtonOK.Location = New System.Drawing.Point(400, 17)
+        Me.ButtonOK.Name = "ButtonOK"
+        Me.ButtonOK.Size = New System.Drawing.Size(130, 36)
+        Me.ButtonOK.TabIndex = 15
+        Me.ButtonOK.Text = "OK"
+        Me.ButtonOK.UseVisualStyleBackColor = True
+        '
+        'TopRebar1
+        '
+        Me.TopRebar1.CommandManager = Me.UiCommandManager1
+        Me.TopRebar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.TopRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.TopRebar1.Name = "TopRebar1"
+        Me.TopRebar1.Size = New System.Drawing.Size(686, 0)
+        '
+        'UiCommandManager1
+        '
+        Me.UiCommandManager1.BottomRebar = Me.BottomRebar1
+        Me.UiCommandManager1.Commands.AddRange(New Janus.Windows.UI.CommandBars.UICommand() {Me.mnu_Filter, Me.mnu_Customize})
+        Me.UiCommandManager1.ContainerControl = Me
+        Me.UiCommandManager1.ContextMenus.AddRange(New Janus.Windows.UI.CommandBars.UIContextMenu() {Me.UiContextMenu1})
+        '
+        '
+        '
+        Me.UiCommandManager1.EditContextMenu.Key = ""
+        Me.UiCommandManager1.Id = New System.Guid("bbe929ce-5046-4e5e-bded-0f546030f697")
+        Me.UiCommandManager1.ImageList = Me.imgMenu
+        Me.UiCommandManager1.LeftRebar = Me.LeftRebar1
+        Me.UiCommandManager1.OfficeColorScheme = CType(4, Janus.Windows.UI.OfficeColorScheme)
+        Me.UiCommandManager1.RightRebar = Me.RightRebar1
+        Me.UiCommandManager1.ShowAddRemoveButton = Janus.Windows.UI.InheritableBoolean.[False]
+        Me.UiCommandManager1.ShowCustomizeButton = Janus.Windows.UI.InheritableBoolean.[False]
+        Me.UiCommandManager1.TopRebar = Me.TopRebar1
+        Me.UiCommandManager1.VisualStyle = CType(6, Janus.Windows.UI.VisualStyle)
+        '
+        'BottomRebar1
+        '
+        Me.BottomRebar1.CommandManager = Me.UiCommandManager1
+        Me.BottomRebar1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.BottomRebar1.Location = New System.Drawing.Point(0, 219)
+        Me.BottomRebar1.Name = "BottomRebar1"
+        Me.BottomRebar1.Size = New System.Drawing.Size(662, 0)
+        '
+        'mnu_Filter
+        '
+        Me.mnu_Filter.ImageIndex = 93
+        Me.mnu_Filter.Key = "mnu_Filter"
+        Me.mnu_Filter.Name = "mnu_Filter"
+        Me.mnu_Filter.Text = "Filter Row"
+        Me.mnu_Filter.ToolTipText = "Turn ON/OFF in-line filter row"
+        '
+        'mnu_Customize
+        '
+        Me.mnu_Customize.ImageIndex = 68
+        Me.mnu_Customize.Key = "mnu_Customize"
+        Me.mnu_Customize.Name = "mnu_Customize"
+        Me.mnu_Customize.Text = "Customize Columns..."
+        Me.mnu_Customize.ToolTipText = "Open Customize Columns..."
+        '
+        'UiContextMenu1
+        '
+        Me.UiContextMenu1.CommandManager = Me.UiCommandManager1
+        Me.UiContextMenu1.Commands.AddRange(New Janus.Windows.UI.CommandBars.UICommand() {Me.mnu_Filter2, Me.mnu_Customize2})
+        Me.UiContextMenu1.Key = "ContextMenu1"
+        '
+        'mnu_Filter2
+        '
+        Me.mnu_Filter2.Key = "mnu_Filter"
+        Me.mnu_Filter2.Name = "mnu_Filter2"
+        '
+        'mnu_Customize2
+        '
+        Me.mnu_Customize2.Key = "mnu_Customize"
+        Me.mnu_Customize2.Name = "mnu_Customize2"
+        '
+        'LeftRebar1
+        '
+        Me.LeftRebar1.CommandManager = Me.UiCommandManager1
+        Me.LeftRebar1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.LeftRebar1.Location = New System.Drawing.Point(0, 28)
+        Me.LeftRebar1.Name = "LeftRebar1"
+        Me.LeftRebar1.Size = New System.Drawing.Size(0, 191)
+        '
+        'RightRebar1
+        '
+        Me.RightRebar1.CommandManager = Me.UiCommandManager1
+        Me.RightRebar1.Dock = System.Windows.Forms.DockStyle.Right
+        Me.RightRebar1.Location = New System.Drawing.Point(662, 28)
+        Me.RightRebar1.Name = "RightRebar1"
+        Me.RightRebar1.Size = New System.Drawing.Size(0, 191)
+        '
+        'uiBtnImportTable
+        '
+        Me.uiBtnImportTable.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnImportTable.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnImportTable.ImageOptions.ImageIndex = 77
+        Me.uiBtnImportTable.ImageOptions.ImageList = Me.imgMenu
+        Me.uiBtnImportTable.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnImportTable.Location = New System.Drawing.Point(12, 244)
+        Me.uiBtnImportTable.Name = "uiBtnImportTable"
+        Me.uiBtnImportTable.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.uiBtnImportTable.Size = New System.Drawing.Size(186, 36)
+        Me.uiBtnImportTable.TabIndex = 217
+        Me.uiBtnImportTable.Text = "Select source data from Act"
+        '
+        'lblExcelFile
+        '
+        Me.lblExcelFile.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblExcelFile.Location = New System.Drawing.Point(9, 328)
+        Me.lblExcelFile.Name = "lblExcelFile"
+        Me.lblExcelFile.Size = New System.Drawing.Size(666, 16)
+        Me.lblExcelFile.TabIndex = 218
+        Me.lblExcelFile.Text = "lblExcelFile"
+        '
+        'uiBtnEditExcel
+        '
+        Me.uiBtnEditExcel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnEditExcel.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnEditExcel.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnEditExcel.Location = New System.Drawing.Point(204, 286)
+        Me.uiBtnEditExcel.Name = "uiBtnEditExcel"
+        Me.uiBtnEditExcel.Size = New System.Drawing.Size(78, 36)
+        Me.uiBtnEditExcel.TabIndex = 219
+        Me.uiBtnEditExcel.Text = "Edit"
+        '
+        'uiBtnCreate
+        '
+        Me.uiBtnCreate.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnCreate.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hide
+        Me.uiBtnCreate.Enabled = False
+        Me.uiBtnCreate.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleCenter
+        Me.uiBtnCreate.Location = New System.Drawing.Point(204, 244)
+        Me.uiBtnCreate.Name = "uiBtnCreate"
+        Me.uiBtnCreate.Size = New System.Drawing.Size(78, 36)
+        Me.uiBtnCreate.TabIndex = 220
+        Me.uiBtnCreate.Text = "Import"
+        '
+        'txtButtonText
+        '
+        Me.txtButtonText.Location = New System.Drawing.Point(400, 272)
+        Me.txtButtonText.Name = "txtButtonText"
+        Me.txtButtonText.Size = New System.Drawing.Size(235, 21)
+        Me.txtButtonText.TabIndex = 221
+        '
+        'lblButtonText
+        '
+        Me.lblButtonText.AutoSize = True
+        Me.lblButtonText.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblButtonText.Location = New System.Drawing.Point(400, 249)
+        Me.lblButtonText.Name = "lblButtonText"
+        Me.lblButtonText.Size = New System.Drawing.Size(112, 16)
+        Me.lblButtonText.TabIndex = 222
+        Me.lblButtonText.Text = "Text on the button"
+        '
+        'chkRunMath
+        '
+        Me.chkRunMath.AutoSize = True
+        Me.chkRunMath.Location = New System.Drawing.Point(400, 308)
+        Me.chkRunMath.Name = "chkRunMath"
+        Me.chkRunMath.Size = New System.Drawing.Size(172, 17)
+        Me.chkRunMath.TabIndex = 223
+        Me.chkRunMath.Text = "Run all math functions on click "
+        Me.chkRunMath.UseVisualStyleBackColor = True
+        '
+        'wzdDropdownCascade
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(686, 418)
+        Me.Controls.Add(Me.chkRunMath)
+        Me.Controls.Add(Me.lblButtonText)
+        Me.Controls.Add(Me.txtButtonText)
+        Me.Controls.Add(Me.uiBtnCreate)
+        Me.Controls.Add(Me.uiBtnEditExcel)
+        Me.Controls.Add(Me.lblExcelFile)
+        Me.Controls.Add(Me.uiBtnImportTable)
+        Me.Controls.Add(Me.uiBtnIMprtExcel)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblSource)
+        Me.Controls.Add(Me.lbVisible)
+        Me.Controls.Add(Me.lbAvail)
+        Me.Controls.Add(Me.uiBtnMoveDown)
+        Me.Controls.Add(Me.uiBtnMoveUp)
+        Me.Controls.Add(Me.uiBtnRemove)
+        Me.Controls.Add(Me.uiBtnAdd)
+        Me.Controls.Add(Me.TopRebar1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "wzdDropdownCascade"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Wizard Dropdown Property"
+        Me.Controls.SetChildIndex(Me.TopRebar1, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAdd, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnRemove, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnMoveUp, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnMoveDown, 0)
+        Me.Controls.SetChildIndex(Me.lbAvail, 0)
+        Me.Controls.SetChildIndex(Me.lbVisible, 0)
+        Me.Controls.SetChildIndex(Me.lblSource, 0)
+        Me.Controls.SetChildIndex(Me.Label1, 0)
+        Me.Controls.SetChildIndex(Me.pnlBottonMaster, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnIMprtExcel, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnImportTable, 0)
+        Me.Controls.SetChildIndex(Me.lblExcelFile, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnEditExcel, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnCreate, 0)
+        Me.Controls.SetChildIndex(Me.txtButtonText, 0)
+        Me.Controls.SetChildIndex(Me.lblButtonText, 0)
+        Me.Controls.SetChildIndex(Me.chkRunMath, 0)
+        Me.pnlBottonMaster.ResumeLayout(False)
+        CType(Me.lbVisible, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbAvail, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.UiCommandManager1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.UiContextMenu1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents ButtonCancel As System.Windows.Forms.Button
+    Friend WithEvents ButtonOK As System.Windows.Forms.Button
+    Friend WithEvents TopRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents UiCommandManager1 As Janus.Windows.UI.CommandBars.UICommandManager
+    Friend WithEvents BottomRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents mnu_Filter As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnu_Customize As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents UiContextMenu1 As Janus.Windows.UI.CommandBars.UIContextMenu
+    Friend WithEvents mnu_Filter2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnu_Customize2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents imgMenu As System.Windows.Forms.ImageList
+    Friend WithEvents LeftRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents RightRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents lbVisible As DevExpress.XtraEditors.ImageListBoxControl
+    Friend WithEvents lbAvail As DevExpress.XtraEditors.ImageListBoxControl
+    Friend WithEvents uiBtnMoveDown As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnMoveUp As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnRemove As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnAdd As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents uiBtnIMprtExcel As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents XtraGridBlending1 As DevExpress.XtraGrid.Blending.XtraGridBlending
+    Friend WithEvents lblSource As System.Windows.Forms.Label
+    Friend WithEvents uiBtnImportTable As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents lblExcelFile As System.Windows.Forms.Label
+    Friend WithEvents uiBtnEditExcel As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnCreate As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents lblButtonText As System.Windows.Forms.Label
+    Friend WithEvents txtButtonText As System.Windows.Forms.TextBox
+    Friend WithEvents chkRunMath As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,3 @@
+Partial Class AttachedToCustomTable
+
+End Class

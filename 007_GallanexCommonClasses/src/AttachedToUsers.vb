@@ -1,0 +1,7 @@
+''' <summary>
+''' This is separate from CustomControls.AttachedToUsers and, being Friend, is visible only
+''' inside this assembly.
+''' </summary>
+Friend Class AttachedToUsers
+
+End Class

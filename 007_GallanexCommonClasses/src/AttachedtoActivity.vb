@@ -1,0 +1,3 @@
+Partial Class AttachedtoActivity
+
+End Class

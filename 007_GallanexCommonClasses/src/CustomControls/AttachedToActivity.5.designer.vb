@@ -1,0 +1,82 @@
+Namespace CustomControls
+    Partial Class AttachedToActivity
+        Inherits System.Windows.Forms.UserControl
+
+        Friend WithEvents mnuCustomFields21 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityNew4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityEdit4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityDelete4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityDuplicate3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator42 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuExpand3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuCollapse3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuActivitySchedule1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator43 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuOutPut2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuSettings3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuColumnsCustomize3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator44 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuGotoGroups2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuGoToCompanies2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator45 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuExport2Excel4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuPrint2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityNew5 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityEdit5 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityDelete5 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEntityDuplicate4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator46 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuSettings4 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuLayoutDetailsDesigner3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuLayoutGridexDesigner3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator47 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuExport2Excel5 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuRefresh2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator48 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuPrintList2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents UiCommandBar2 As Janus.Windows.UI.CommandBars.UICommandBar
+        Friend WithEvents ACT_Schedule1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuEdit1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuClose1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuDelete1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator61 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuColor3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator62 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuDocuments3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator63 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuQuery1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator64 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuColumns3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator65 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents SORT2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents GROUPBY2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents EXPAND2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents COLLAPSE2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator66 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents REFRESHTASKS1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator67 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents EXPORT2EXCEL3 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuOptions1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator68 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents PRINT1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuHelp1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuColor2 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents COLOR As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents REFRESHTASKS As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents PRINT As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Export As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents EXPORT2EXCEL1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents EXPORT2EXCELCOLOR1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator24 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents EXPORT2OTHER1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents FILTER As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents FILTEROFF As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents TASKRULES As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents COLORRULES As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents OPTIONS As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuACT_TagMode1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents mnuACT_editMode1 As Janus.Windows.UI.CommandBars.UICommand
+        Friend WithEvents Separator25 As Janus.Windows.UI.CommandBars.UICommand
+
+    End Class
+End Namespace

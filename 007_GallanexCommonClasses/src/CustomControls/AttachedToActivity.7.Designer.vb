@@ -1,0 +1,80 @@
+Namespace CustomControls
+Partial Public Class AttachedToActivity
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents mnuDocuments2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocumentCreate As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocumentEmail As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocumentsAdd As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocumentsOpen As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuModes As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_editMode2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_TagMode2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQuery2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryNew2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQuerySave2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator29 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryFilterRow2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator49 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryManage2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryClear2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryNew3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQuerySave3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryFilterRow3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryManage3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryClear3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumns2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetNew3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetSave3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator50 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsCustomize4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator51 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetManager3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetNew4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetSave4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsCustomize5 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnSetManager4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOptions2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_editMode3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_TagMode3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator52 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents HEADER2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents APPEARENCE2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator53 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewToolbar1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewFilterPanel1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator54 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_ExportTo2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator55 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewCardStyle2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents RESETPANELS2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelp2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpInteractive2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpPDF2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator56 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpForum2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator57 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAbout2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpInteractive3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpPDF3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelpForum3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAbout3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEdit As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_ViewDetails1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator58 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Reschedule1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_ReAssignUser1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator59 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuChange1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDelete As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachto2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToProject1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator60 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToContact3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToCompanies3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToGroups3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToContact4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToCompanies4 As Janus.Windows.UI.CommandBars.UICommand
+
+End Class
+End Namespace

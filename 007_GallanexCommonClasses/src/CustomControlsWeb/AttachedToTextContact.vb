@@ -1,0 +1,26 @@
+Imports System.ComponentModel
+
+
+Namespace CustomControlsWeb
+<Category("ACT!"), _
+Description("ACT! Table "), _
+Browsable(True), _
+ System.ComponentModel.Localizable(True), _
+ System.Drawing.ToolboxBitmap(GetType(System.Windows.Forms.TextBox)), _
+ Editor("System.ComponentModel.Design.MultilineStringEditor, System.Design, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", GetType(System.Drawing.Design.UITypeEditor))> _
+Public Class AttachedToTextContact
+    Inherits AttachedTo
+
+#Region " Properties "
+
+    Public Sub New()
+        ' Ties this box to the Contact table, ordered by "LastName" rather than a display name.
+        ACTTable = "Contact"
+        ACTTableOrder = "LastName"
+        ' Tab index 999 puts this box after controls with lower indexes.
+        Me.TabIndex = 999
+    End Sub
+#End Region
+
+End Class
+End Namespace

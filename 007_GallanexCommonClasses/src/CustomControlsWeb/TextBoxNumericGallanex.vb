@@ -1,0 +1,379 @@
+Imports System.ComponentModel
+Imports Act.Framework.CustomEntities
+Imports Gallanex.Common.utilities
+Imports Gallanex.Common.Classes.CustomControls
+Imports Gallanex.UIBase
+
+Namespace CustomControlsWeb
+<System.Drawing.ToolboxBitmap(GetType(System.Windows.Forms.TextBox))> _
+Public Class TextBoxNumericGallanex
+
+    Inherits Janus.Web.GridEX.EditControls.NumericEditBox
+
+#Region " Properties "
+    Private _EntityName As String = String.Empty
+   
+    <Browsable(False)> _
+    Public Overloads Property Size() As String
+        Get
+            ' The getter returns "Height, Width", but the setter reads "Width, Height", so a value
+            ' read back cannot be written back unchanged.
+            Return Style("Height") & ", " & Style("Width")
+        End Get
+        Set(ByVal value As String)
+            ' Text is "Width, Height": "120, 20" gives Width 120px and Height 20px. Without a
+            ' comma, Height gets the whole text and then the Width line throws
+            ' ArgumentOutOfRangeException.
+            Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
+            Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+        End Set
+    End Property
+    <Browsable(False)> _
+    Public Overloads Property Location() As String
+        Get
+            Return Style("Left") & ", " & Style("Top")
+        End Get
+        Set(ByVal value As String)
+            ' Text is "Left, Top": "10, 30" gives Left 10px and Top 30px. Without a comma, Top is
+            ' set before the Left line throws.
+            Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
+            Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+        End Set
+    End Property
+    <Browsable(False)> _
+    Public Overloads Property Font() As String
+        Get
+            Return Style("Font")
+        End Get
+        Set(ByVal value As String)
+            Dim _font As System.Drawing.Font
+            Dim converter As TypeConverter
+            ' The text is parsed with the current UI culture, so its separators and units must
+            ' match that culture.
+            converter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
+            _font = DirectCast(converter.ConvertFromString(Nothing, _
+            System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+
+            Style("font-family") = _font.Name
+            Style("font-size") = _font.Size.ToString() & "pt"
+            ' Style entries are only ever added here, never cleared, so a later non-bold or
+            ' non-italic font does not undo an earlier one.
+            If _font.Bold Then Style("font-weight") = "700"
+            If _font.Italic Then Style("font-style") = "italic"
+            If _font.Underline Then Style("text-decoration") = "underline"
+            ' This runs after the underline check, so a font with both underline and strikeout
+            ' ends up as line-through only.
+            If _font.Strikeout Then Style("text-decoration") = "line-through"
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Public ReadOnly Property ACTPropertyName() As String
+        Get
+            ' Always the fixed name of the control's Value property, whatever field is bound.
+            Return "Value"
+        End Get
+
+    End Property
+
+
+    Public Sub New()
+
+        ValueType = CType(9, Janus.Web.GridEX.NumericEditValueType)
+
+    End Sub
+
+
+    Private Sub SetVisibleControls()
+
+    End Sub
+
+    Private _EntityDescriptor As CustomEntityDescriptor
+    Private _EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
+    Private _EntityBindingSource As BindingSource
+    Private _EntityList As CustomEntityList(Of CustomSubEntityGallanex)
+    Private _EntityIcon As Icon
+    Private _EntityBitMap As Bitmap
+    Private _HostFramework As Act.Framework.ActFramework
+    <Browsable(False)> _
+    Property HostFramework() As Act.Framework.ActFramework
+        Get
+            Return _HostFramework
+        End Get
+        Set(ByVal value As Act.Framework.ActFramework)
+            _HostFramework = value
+        End Set
+    End Property
+
+    <Category("ACT!"), _
+    Browsable(True), _
+    System.ComponentModel.TypeConverter(GetType(ACTTableTypeConverterWithEntity))> _
+    Property EntityName() As String
+        Get
+            Return _EntityName
+        End Get
+        Set(ByVal value As String)
+            _EntityName = value
+        End Set
+    End Property
+
+    <Browsable(True)> _
+    Property EntityDescriptor() As CustomEntityDescriptor
+        Get
+            Return _EntityDescriptor
+        End Get
+        Set(ByVal value As CustomEntityDescriptor)
+            _EntityDescriptor = value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Property EntityManager() As CustomSubEntityManager(Of CustomSubEntityGallanex)
+        Get
+            Return _EntityManager
+        End Get
+        Set(ByVal value As CustomSubEntityManager(Of CustomSubEntityGallanex))
+            ' Assigning a manager runs RefreshUI at once, so ACTField and HostFramework must
+            ' already be set by then. Assigning Nothing does not clear a resolved descriptor.
+            _EntityManager = value
+            If Not value Is Nothing Then
+                RefreshUI(Nothing)
+            End If
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Property EntityBindingSource() As BindingSource
+        Get
+            Return _EntityBindingSource
+        End Get
+        Set(ByVal value As BindingSource)
+            ' The handler is removed from the old source first, so a replaced source stops causing
+            ' refreshes and the handler is never attached twice.
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
+            _EntityBindingSource = value
+            If Not value Is Nothing Then
+                AddHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Property EntityList() As CustomEntityList(Of CustomSubEntityGallanex)
+        Get
+            Return _EntityList
+        End Get
+        Set(ByVal value As CustomEntityList(Of CustomSubEntityGallanex))
+            _EntityList = value
+        End Set
+    End Property
+    <Browsable(False)> _
+    Public ReadOnly Property EntityDisplayName() As String
+        Get
+            ' Throws NullReferenceException if EntityDescriptor has not been set.
+            Return EntityDescriptor.DisplayName
+        End Get
+    End Property
+
+    <Browsable(False)> _
+    Property EntityIcon() As Icon
+        Get
+            Return _EntityIcon
+        End Get
+        Set(ByVal value As Icon)
+            _EntityIcon = value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Property EntityBitMap() As Bitmap
+        Get
+            Return _EntityBitMap
+        End Get
+        Set(ByVal value As Bitmap)
+            _EntityBitMap = value
+        End Set
+    End Property
+
+#Region "Act! Table and Field Properties"
+    Private _ACTField As String = String.Empty
+    Private _ACTFieldDescriptor As CustomEntityFieldDescriptor
+    Private _ACTFieldType As Act.Framework.Database.FieldDataType = CType(1, Act.Framework.Database.FieldDataType)
+    Private _ACTBindable As Boolean = True
+    Private _ACTisRemovable As Boolean = True
+
+    <Category("ACT!"), _
+    Description("Set the ACT! field to bind to"), _
+    Browsable(True), _
+    System.ComponentModel.TypeConverter(GetType(ACTCustomTableFieldList))> _
+     Property ACTField() As String
+        Get
+            Return _ACTField
+        End Get
+        Set(ByVal value As String)
+            _ACTField = value
+        End Set
+    End Property
+
+    Private _ACTSecurity As String = String.Empty
+    <System.ComponentModel.Editor(GetType(_ComponentEditors.myFormPropertyEditor), GetType(System.Drawing.Design.UITypeEditor)), _
+   Description("The users and/or teams which have privileges to this feild"), _
+    Browsable(True), _
+    Category("ACT!")> _
+   Property ACTSecurity() As String
+        Get
+            Return _ACTSecurity
+        End Get
+        Set(ByVal value As String)
+            _ACTSecurity = value
+        End Set
+    End Property
+
+
+    <Browsable(False)> _
+    Property ACTFieldDescriptor() As CustomEntityFieldDescriptor
+        Get
+            Return _ACTFieldDescriptor
+        End Get
+        Set(ByVal value As CustomEntityFieldDescriptor)
+            _ACTFieldDescriptor = value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Property ACTFieldType() As Act.Framework.Database.FieldDataType
+        Get
+            Return _ACTFieldType
+        End Get
+        Set(ByVal value As Act.Framework.Database.FieldDataType)
+            _ACTFieldType = value
+        End Set
+    End Property
+
+    <Category("ACT!"), _
+    Browsable(False), _
+    Description("Is this control bindable to an ACT! field ")> _
+    Property ACTBindable() As Boolean
+        Get
+            Return _ACTBindable
+        End Get
+
+        Set(ByVal value As Boolean)
+            _ACTBindable = value
+        End Set
+    End Property
+
+    <Category("ACT!"), _
+    DefaultValue(True), _
+    Browsable(False), _
+    Description("Can the end-user remove this control from the form."), _
+    TypeConverter(GetType(DesignerTypeConverter))> _
+    Property ACTisRemovable() As String
+        Get
+            Return _ACTisRemovable
+        End Get
+        Set(ByVal value As String)
+            _ACTisRemovable = value
+        End Set
+    End Property
+
+#End Region
+
+    <Browsable(False)> _
+    Property FieldDescriptor() As CustomEntityFieldDescriptor
+        Get
+            Return _ACTFieldDescriptor
+        End Get
+        Set(ByVal value As CustomEntityFieldDescriptor)
+        End Set
+    End Property
+
+    Private _isEnabled As Boolean = True
+    <Browsable(False)> _
+     Property isEnabled() As Boolean
+        Get
+            Return _isEnabled
+        End Get
+        Set(ByVal value As Boolean)
+            _isEnabled = value
+            ' Only True changes the colour. Setting False leaves BackColor as it was.
+            If value Then
+                BackColor = System.Drawing.Color.White
+            End If
+        End Set
+    End Property
+
+    Dim imgNotEnabled As Bitmap = Nothing
+    Dim imgNotVisible As Bitmap = Nothing
+    Private _isVisible As Boolean = True
+    <Browsable(False)> _
+     Property isVisible() As Boolean
+        Get
+            Return _isVisible
+        End Get
+        Set(ByVal value As Boolean)
+            _isVisible = value
+        End Set
+    End Property
+
+    Private _tooltip As String = String.Empty
+    <Category("ACT!"), _
+    Browsable(True)> _
+     Property Tooltip() As String
+        Get
+            Return _tooltip
+        End Get
+        Set(ByVal value As String)
+            _tooltip = value
+        End Set
+    End Property
+#End Region
+
+#Region " Methods "
+
+    ''' <summary>
+    ''' Looks up ACTField among the manager's fields and applies its attributes. Every failure is
+    ''' logged and swallowed, so callers never see an exception.
+    ''' </summary>
+    Private Sub RefreshUI(ByVal sender As Object)
+        Try
+            ' Once a descriptor is found, every later call stops here. The field is resolved only
+            ' once, and a later change to ACTField has no effect.
+            If Not ACTFieldDescriptor Is Nothing Then
+                'The binding has been set up elsewhere
+                Exit Sub
+            End If
+            If EntityManager Is Nothing Then
+                ' This throw is caught below and only logged.
+                Throw New Exception("Entity Manager name can not be blank: RefreshUI")
+            End If
+            ACTFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(Me.ACTField, EntityManager)
+            If Not ACTFieldDescriptor Is Nothing Then
+                ' Runs only when the alias was found.
+                SetAttributes.bi(HostFramework, Me, ACTFieldDescriptor, EntityManager)
+                SetVisibleControls()
+            Else
+                ' An unknown field hides and disables the box, except names beginning "ACTIVITY "
+                ' or "TBL_ACTIVITY ", which stay as they are.
+                If Not ACTField.StartsWith("ACTIVITY ") And Not ACTField.StartsWith("TBL_ACTIVITY ") Then
+                    Me.Enabled = False
+                    Me.Visible = False
+                End If
+            End If
+
+        Catch ex As Exception
+            LogError.Write(ex, "RefreshUI: ACTFIELD:" & ACTField)
+
+        End Try
+    End Sub
+
+    Private Sub EntityChanged(ByVal sender As Object, ByVal e As EventArgs)
+        RefreshUI(sender)
+    End Sub
+
+#End Region
+
+End Class
+End Namespace

@@ -1,0 +1,20 @@
+Imports System.Windows.Forms
+Public Class EditorSelectFields
+#Region "Public variables"
+	''' <summary>
+	''' Shared field, so every form instance reads and sets one path.
+	''' </summary>
+	Private Shared _FileNameandPath As String = String.Empty
+
+	Public Property FileNameandPath() As String
+		Get
+			Return _FileNameandPath
+		End Get
+		Set(ByVal value As String)
+			_FileNameandPath = value
+		End Set
+	End Property
+
+#End Region
+
+End Class

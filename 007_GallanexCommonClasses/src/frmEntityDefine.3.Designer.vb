@@ -1,0 +1,4 @@
+Partial Class frmEntityDefine
+    Inherits System.Windows.Forms.Form
+
+End Class

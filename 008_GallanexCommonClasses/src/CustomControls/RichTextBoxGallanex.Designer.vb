@@ -1,0 +1,28 @@
+Imports Gallanex.Common.Utilities
+Namespace CustomControls
+Partial Class RichTextBoxGallanex
+
+    Private Sub InitializeComponent()
+
+
+        Try
+
+            Me.SuspendLayout()
+
+            Me.BorderStyle = Windows.Forms.BorderStyle.None
+            Me.Name = "RichTextBoxGallanex"
+            Me.Size = New System.Drawing.Size(630, 150)
+
+
+            Me.SpellCheckMode = CType(1, DevExpress.XtraSpellChecker.SpellCheckMode)
+
+            Me.ResumeLayout(False)
+
+        Catch ex As Exception
+            LogError.Write(ex, "RichtextBoxGallanex:InitializeComponent")
+        End Try
+
+    End Sub
+
+End Class
+End Namespace

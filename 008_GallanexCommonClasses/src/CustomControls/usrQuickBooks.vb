@@ -1,0 +1,6 @@
+Namespace CustomControls
+   Public Class usrQuickBooks
+
+
+   End Class
+End Namespace

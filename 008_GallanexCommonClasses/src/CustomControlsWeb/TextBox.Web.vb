@@ -1,0 +1,598 @@
+#Region " Imports "
+
+Imports System.Web.UI.WebControls
+Imports System.Windows.Forms
+Imports System.Web.UI
+
+Imports System.Drawing
+Imports System.Drawing.Design
+Imports Janus.Web.GridEX
+Imports Act.Framework.Database
+
+Imports Gallanex.Common.Classes.CustomControls
+Imports Gallanex.Common.Utilities
+
+Imports System.ComponentModel
+
+Imports Act.Framework.CustomEntities
+Imports Act.Framework
+
+#End Region
+
+Namespace CustomControlsWeb
+
+    ''' <summary>
+    ''' A web text box bound to one custom sub-entity field; Value turns the entered text into the
+    ''' numeric type chosen by ValueType.
+    ''' </summary>
+    <ToolboxBitmap(GetType(System.Web.UI.WebControls.TextBox))> _
+    Public Class TextBoxGallanex
+        Inherits System.Web.UI.WebControls.TextBox
+
+#Region " Properties "
+
+#Region "  Item & Line Designer "
+
+        ''' <summary>
+        ''' The numbers only tell the choices apart. 0 is not a member, and any value outside 1 to
+        ''' 11 makes Value return Nothing.
+        ''' </summary>
+        Public Enum ValueTypes
+            _Byte = 1
+            _Decimal = 2
+            _Double = 3
+            _Int16 = 4
+            _Int32 = 5
+            _Int64 = 6
+            _SByte = 7
+            _Single = 8
+            _UInt16 = 9
+            _UInt32 = 10
+            _UInt64 = 11
+        End Enum
+
+        ''' <summary>
+        ''' New controls parse their text as Decimal unless ValueType is set.
+        ''' </summary>
+        Dim _ValueType As ValueTypes = ValueTypes._Decimal
+
+        ''' <summary>
+        ''' Empty text gives Nothing, not DBNull.Value. For Byte through Int64, text that fails
+        ''' TryParse gives DBNull.Value, so "300" as Byte or "abc" as Int32 gives DBNull.Value, and
+        ''' "42" as Int32 gives 42.
+        ''' </summary>
+        Public Property Value() As Object
+            Get
+                Dim retVal As Object = Nothing
+                If Me.Text <> String.Empty Then
+                    Try
+                        Select Case ValueType
+
+                            Case ValueTypes._Byte
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Byte.TryParse(Me.Text, 0) Then
+                                    Return Convert.ToByte(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+
+                            Case ValueTypes._Decimal
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Decimal.TryParse(Me.Text, Decimal.Zero) Then
+                                    Return Convert.ToDecimal(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+
+                            Case ValueTypes._Double
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Double.TryParse(Me.Text, 0) Then
+                                    Return Convert.ToDouble(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+
+                            Case ValueTypes._Int16
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Int16.TryParse(Me.Text, 0) Then
+                                    Return Convert.ToInt16(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+                            Case ValueTypes._Int32
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Int32.TryParse(Me.Text, 0) Then
+                                    Return Convert.ToInt32(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+                            Case ValueTypes._Int64
+                                If String.IsNullOrEmpty(Me.Text) Then
+                                    Return DBNull.Value
+                                ElseIf Int64.TryParse(Me.Text, 0) Then
+                                    Return Convert.ToInt64(Me.Text)
+                                Else
+                                    Return DBNull.Value
+                                End If
+                            Case ValueTypes._SByte
+                                ' SByte, Single and the unsigned types convert with no pre-check:
+                                ' "-1" as UInt16 or "abc" as Single throws, and the Catch below
+                                ' returns Nothing, not DBNull.Value.
+                                Return Convert.ToSByte(Me.Text)
+                            Case ValueTypes._Single
+                                Return Convert.ToSingle(Me.Text)
+                            Case ValueTypes._UInt16
+                                Return Convert.ToUInt16(Me.Text)
+                            Case ValueTypes._UInt32
+                                Return Convert.ToUInt32(Me.Text)
+                            Case ValueTypes._UInt64
+                                Return Convert.ToUInt64(Me.Text)
+
+                            Case Else
+                                Return Nothing
+                        End Select
+
+                        retVal = Nothing
+
+                    Catch ex As Exception
+                        ' Any conversion exception ends here and the getter returns Nothing.
+                        retVal = Nothing
+                    End Try
+                Else
+                    retVal = Nothing
+                End If
+                Return retVal
+            End Get
+            Set(ByVal Value As Object)
+                ' Nothing leaves the text unchanged. DBNull.Value is not Nothing and its ToString
+                ' is empty, so it clears the text. Other values use their culture-dependent
+                ' ToString.
+                If Not Value Is Nothing Then
+                    Me.Text = Value.ToString
+                End If
+
+            End Set
+        End Property
+
+        Public Property ValueType() As ValueTypes
+            Get
+                Return _ValueType
+            End Get
+            Set(ByVal Value As ValueTypes)
+                _ValueType = Value
+            End Set
+        End Property
+
+
+#End Region
+
+#Region " Custom Properties "
+
+
+        Private _EntityName As String = String.Empty
+        Private _EntityID As String = String.Empty
+        Private _EntityDescriptor As CustomEntityDescriptor
+        Private _EntityBindingSource As BindingSource
+        Private _EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
+        Private _EntityList As CustomEntityList(Of CustomSubEntityGallanex)
+        Private _EntityIcon As Icon
+        Private _EntityBitMap As Bitmap
+
+        Private _HostFramework As ActFramework
+
+        Private _ACTField As String = String.Empty
+        Private _ACTFieldDescriptor As CustomEntityFieldDescriptor
+        Private _ACTFieldType As FieldDataType = CType(1, FieldDataType)
+        Private _ACTBindable As Boolean = True
+        Private _ACTisRemovable As Boolean = True
+        Private _ACTSecurity As String = String.Empty
+
+        Private imgNotEnabled As Bitmap = Nothing
+        Private imgNotVisible As Bitmap = Nothing
+        Private _isEnabled As Boolean = True
+        Private _isVisible As Boolean = True
+        Private _tooltip As String = String.Empty
+        ''' <summary>
+        ''' Stored as Object holding a Boolean; the property converts it to and from Boolean.
+        ''' </summary>
+        Private _SelectFieldOnEntry As Object = False
+
+
+#End Region
+
+#End Region
+
+#Region " Designer Properties "
+
+        <Browsable(False)> _
+        Public Property Size() As String
+            Get
+                Return Me.Style("Height") & ", " & Me.Style("Width")
+            End Get
+            Set(ByVal value As String)
+                Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Me.Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property Location() As String
+            Get
+                Return Me.Style("Left") & ", " & Me.Style("Top")
+            End Get
+            Set(ByVal value As String)
+                Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Me.Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property Font() As String
+            Get
+                Return Me.Style("Font")
+            End Get
+            Set(ByVal value As String)
+                Dim fnt As System.Drawing.Font
+                Dim converter As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
+                fnt = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+                Me.Style("font-family") = fnt.Name
+                Me.Style("font-size") = fnt.Size.ToString & "pt"
+                If fnt.Bold Then Me.Style("font-weight") = "700"
+                If fnt.Italic Then Me.Style("font-style") = "italic"
+                If fnt.Underline Then Me.Style("text-decoration") = "underline"
+                If fnt.Strikeout Then Me.Style("text-decoration") = "line-through"
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public ReadOnly Property ACTPropertyName() As String
+            Get
+                ' This control reports "Text" as its bound property, where the currency box
+                ' reports "Value".
+                Return "Text"
+            End Get
+        End Property
+
+#End Region
+
+#Region " Private Methods "
+
+        Private Sub SetVisibleControls()
+            Exit Sub
+
+        End Sub
+
+#End Region
+
+#Region " Custom Table "
+
+        <Browsable(False)> _
+        Public Property HostFramework() As ActFramework
+            Get
+                Return _HostFramework
+            End Get
+            Set(ByVal value As ActFramework)
+                _HostFramework = value
+                ' Clearing the framework detaches EntityChanged from the current binding source,
+                ' so record changes stop refreshing the control; the source itself stays stored.
+                If (value Is Nothing) And (Not _EntityBindingSource Is Nothing) Then RemoveHandler _EntityBindingSource.CurrentItemChanged, _
+                    AddressOf EntityChanged
+            End Set
+        End Property
+
+        <Browsable(True)> _
+        <TypeConverter(GetType(ACTTableTypeConverterWithEntity))> _
+        <Category("ACT!")> _
+        Public Property EntityName() As String
+            Get
+                Return _EntityName
+            End Get
+            Set(ByVal value As String)
+                _EntityName = value
+            End Set
+        End Property
+
+        <Browsable(True)> _
+        Public Property EntityDescriptor() As CustomEntityDescriptor
+            Get
+                Return _EntityDescriptor
+            End Get
+            Set(ByVal value As CustomEntityDescriptor)
+                _EntityDescriptor = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityID() As String
+            Get
+                Return _EntityID
+            End Get
+            Set(ByVal Value As String)
+                _EntityID = Value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityManager() As CustomSubEntityManager(Of CustomSubEntityGallanex)
+            Get
+                Return _EntityManager
+            End Get
+            Set(ByVal value As CustomSubEntityManager(Of CustomSubEntityGallanex))
+                _EntityManager = value
+
+                ' Assigning a manager resolves the field binding at once. Assigning Nothing keeps
+                ' any descriptor already resolved.
+                If Not value Is Nothing Then RefreshUI(Nothing)
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityBindingSource() As BindingSource
+            Get
+                Return _EntityBindingSource
+            End Get
+            Set(ByVal value As BindingSource)
+                _EntityBindingSource = value
+                If Not value Is Nothing Then
+
+                    ' Removing before adding keeps one subscription when the same source is
+                    ' assigned again; removing a handler that was never added raises no error.
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                    AddHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                Else
+                    If Not _EntityBindingSource Is Nothing Then
+                        RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                    End If
+                End If
+
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityList() As CustomEntityList(Of CustomSubEntityGallanex)
+            Get
+                Return _EntityList
+            End Get
+            Set(ByVal value As CustomEntityList(Of CustomSubEntityGallanex))
+                _EntityList = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public ReadOnly Property EntityDisplayName() As String
+            Get
+                ' Throws NullReferenceException while EntityDescriptor is unset.
+                Return EntityDescriptor.DisplayName
+            End Get
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityIcon() As Icon
+            Get
+                Return _EntityIcon
+            End Get
+            Set(ByVal value As Icon)
+                _EntityIcon = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property EntityBitMap() As Bitmap
+            Get
+                Return _EntityBitMap
+            End Get
+            Set(ByVal value As Bitmap)
+                _EntityBitMap = value
+            End Set
+        End Property
+
+#End Region
+
+#Region " ACT! Properties "
+
+        <TypeConverter(GetType(ACTCustomTableFieldList))> _
+        <Description("Set the ACT! field to bind to")> _
+        <Browsable(True)> _
+        <Category("ACT!")> _
+        Public Property ACTField() As String
+            Get
+                Return _ACTField
+            End Get
+            Set(ByVal value As String)
+                _ACTField = value
+            End Set
+        End Property
+
+        <Description("The users and/or teams which have privileges to this feild")> _
+        <Browsable(True)> _
+        <Editor(GetType(_ComponentEditors.myFormPropertyEditor), GetType(UITypeEditor))> _
+        <Category("ACT!")> _
+        Public Property ACTSecurity() As String
+            Get
+                Return _ACTSecurity
+            End Get
+            Set(ByVal Value As String)
+                _ACTSecurity = Value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property ACTFieldDescriptor() As CustomEntityFieldDescriptor
+            Get
+                Return _ACTFieldDescriptor
+            End Get
+            Set(ByVal value As CustomEntityFieldDescriptor)
+                _ACTFieldDescriptor = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property ACTFieldType() As Act.Framework.Database.FieldDataType
+            Get
+                Return _ACTFieldType
+            End Get
+            Set(ByVal value As Act.Framework.Database.FieldDataType)
+                _ACTFieldType = value
+            End Set
+        End Property
+
+        <Category("ACT!")> _
+        <Description("Is this control bindable to an ACT! field ")> _
+        <Browsable(False)> _
+        Public Property ACTBindable() As Boolean
+            Get
+                Return _ACTBindable
+            End Get
+
+            Set(ByVal value As Boolean)
+                _ACTBindable = value
+            End Set
+        End Property
+
+        <Category("ACT!")> _
+        <TypeConverter(GetType(DesignerTypeConverter))> _
+        <Browsable(False)> _
+        <Description("Can the end-user remove this control from the form.")> _
+        <DefaultValue(True)> _
+        Public Property ACTisRemovable() As String
+            Get
+                ' The field is Boolean and the property is String, so VB converts "True"/"False"
+                ' both ways; other text throws InvalidCastException on set.
+                Return _ACTisRemovable
+            End Get
+            Set(ByVal value As String)
+                _ACTisRemovable = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property FieldDescriptor() As CustomEntityFieldDescriptor
+            Get
+                ' Read-only alias of ACTFieldDescriptor; assigning to it changes nothing.
+                Return _ACTFieldDescriptor
+            End Get
+            Set(ByVal Value As CustomEntityFieldDescriptor)
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public Property isVisible() As Boolean
+            Get
+                Return _isVisible
+            End Get
+            Set(ByVal Value As Boolean)
+                _isVisible = Value
+            End Set
+        End Property
+
+        <DefaultValue(False)> _
+        <Category("Custom")> _
+        <Browsable(True)> _
+        Public Property SelectFieldOnEntry() As Boolean
+            Get
+                ' Converting back to Boolean cannot fail here, because the setter and the field's
+                ' initial value only ever store Booleans.
+                Return _SelectFieldOnEntry
+            End Get
+            Set(ByVal Value As Boolean)
+                _SelectFieldOnEntry = Value
+
+            End Set
+        End Property
+
+#End Region
+
+#Region "   Bind OnTextChanged Event "
+
+        Private Sub Me_Changed() Handles Me.TextChanged
+            Try
+            Catch ex As Exception
+                Throw ex
+
+            End Try
+        End Sub
+
+#End Region
+
+#Region " Bind Control "
+
+        ' ******************************************************************
+        ' The main function for a bound control - when the selected record 
+        ' in the MAIN GRID changes then so should the Sub ITME GRID
+        ' ******************************************************************
+
+        Private Sub RefreshUI(ByVal sender As Object)
+            ' Errors in this method are logged by the Catch below and never reach the caller.
+            Try
+                If Not ACTFieldDescriptor Is Nothing Then
+                    ' ********************************************
+                    ' We've already set the Field to bind to, 
+                    ' exit sub
+                    ' ********************************************
+                    Exit Sub
+                End If
+
+                If EntityManager Is Nothing Then
+
+                    If ACTField = String.Empty Then
+                        ' *********************************
+                        ' DO NOTHING IF NO FIELD SELECTED
+                        ' *********************************
+                        Exit Sub
+                    Else
+                        ' This exception reaches only the log entry below; the control is left as
+                        ' it is.
+                        Throw (New Exception("Entity Manager name can not be blank: RefreshUI"))
+                    End If
+                End If
+
+                ' ***********************************************
+                ' Set the ACT! field to bind to using the
+                ' Entity Manager
+                ' ***********************************************
+
+                ACTFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(ACTField, EntityManager)
+                ' A found descriptor is kept, so the lookup runs only until it first succeeds; a
+                ' miss leaves it Nothing and the next call tries again.
+                If Not ACTFieldDescriptor Is Nothing Then
+
+                    Set_Attributes_Gallanex(HostFramework, Me, ACTFieldDescriptor, _
+                                           EntityManager, EntityDescriptor)
+
+
+                    SetVisibleControls()
+
+                Else
+                    ' When the lookup fails, fields starting with "ACTIVITY " or "TBL_ACTIVITY "
+                    ' stay shown and enabled; any other field hides and disables the control.
+                    If Not Me.ACTField.StartsWith("ACTIVITY ") And Not Me.ACTField.StartsWith("TBL_ACTIVITY ") Then
+                        Me.Enabled = False
+                        Me.Visible = False
+                    End If
+                End If
+
+            Catch ex As Exception
+                LogError.Write(ex, "RefreshUI: ACTFIELD:" & Me.ACTField)
+            End Try
+
+        End Sub
+
+
+#Region "  Bind Event Handler Function to Entity Binding Source  "
+
+        Private Sub EntityChanged(ByVal sender As Object, ByVal e As EventArgs)
+            ' Fires on each CurrentItemChanged of the binding source; RefreshUI does not use
+            ' sender.
+            RefreshUI(sender)
+        End Sub
+#End Region
+
+#End Region
+
+    End Class
+End Namespace

@@ -1,0 +1,3 @@
+Partial Class dsSmartNoteRules
+
+End Class

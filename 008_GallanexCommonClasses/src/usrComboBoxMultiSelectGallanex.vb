@@ -1,0 +1,6 @@
+''' <summary>
+''' Checked combo, rebars and Edit List menu are built in InitializeComponent.
+''' </summary>
+Public Class usrComboBoxMultiSelectGallanex
+
+End Class

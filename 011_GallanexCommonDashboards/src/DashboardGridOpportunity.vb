@@ -1,0 +1,31 @@
+Imports System.ComponentModel
+Imports System.ComponentModel.Design
+Imports System.Drawing
+Imports Gallanex.Common.Utilities
+Imports Act.Shared.ComponentModel
+''' <summary>
+''' The icon is found as a resource named imgListView.png beside DashboardChartOpportunity, not
+''' beside this class.
+''' </summary>
+<CustomDashboardComponent(True), Designer(GetType(CustomTableDesigner)), ToolboxBitmap(GetType(DashboardChartOpportunity), "imgListView.png"), LayoutToolboxItemFriendlyName()> _
+Public Class DashboardGridOpportunity
+    Inherits DashboardBaseGallanex
+
+    Public Sub New()
+        ' Assigned before InitializeComponent, so table and style are already in place when it
+        ' runs.
+        TableName = "OPPORTUNITY"
+        ComponentStyle = GallanexEnumorators.ComponentStyle.None
+        InitializeComponent(True)
+    End Sub
+
+    ''' <summary>
+    ''' Gets the layout toolbox friendly name.
+    ''' </summary>
+    ''' <value>The layout toolbox friendly name.</value>
+    Public Shared ReadOnly Property LayoutToolboxFriendlyName() As String
+        Get
+            Return "List - Opportunities"
+        End Get
+    End Property
+End Class

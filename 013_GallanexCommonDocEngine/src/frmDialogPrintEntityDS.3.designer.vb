@@ -1,0 +1,59 @@
+Partial Class frmDialogPrintEntityDS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents bbAttachDOC As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonMiniToolbar1 As DevExpress.XtraBars.Ribbon.RibbonMiniToolbar
+    Friend WithEvents PdfExactZoomListBarSubItem3 As DevExpress.XtraPdfViewer.Bars.PdfExactZoomListBarSubItem
+    Friend WithEvents PdfExactZoomListBarSubItem4 As DevExpress.XtraPdfViewer.Bars.PdfExactZoomListBarSubItem
+    Friend WithEvents bbAttachPDF As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents DropDownAttach As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents BarSubItem1 As DevExpress.XtraBars.BarSubItem
+    Friend WithEvents bbsubAttachAsPDF As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbsubAttachAsDOC As DevExpress.XtraBars.BarStaticItem
+    Friend WithEvents BarEditItem3 As DevExpress.XtraBars.BarEditItem
+    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents bbsubAttachAsRTF As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbsubAttachAsTEMPLATE As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents DropDownEmail As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents bbsubEmailAsPDFAttachment As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbsubEmailAsEXCELAttachment As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbsubEmailBodyText As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbsubEmailAsBody As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonEditTemplate As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbRefresh As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents uiLstTemplates As System.Windows.Forms.ListBox
+    Friend WithEvents BarButtonItem1 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GridExReports As Janus.Windows.GridEX.GridEX
+    Friend WithEvents pnlDocname As Panel
+    Friend WithEvents bbShowCodesss As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents bbCurrentRecord As DevExpress.XtraBars.BarCheckItem
+    Friend WithEvents BarButtonItem2 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents GalleryDropDown1 As DevExpress.XtraBars.Ribbon.GalleryDropDown
+    Friend WithEvents BarToggleSwitchItem1 As DevExpress.XtraBars.BarToggleSwitchItem
+    Friend WithEvents bbShowCodes As DevExpress.XtraBars.BarToggleSwitchItem
+    Friend WithEvents bbCurrentRecordOnly As DevExpress.XtraBars.BarToggleSwitchItem
+    Friend WithEvents ChkUseOlder As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents uiLstReports As ListBox
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents uiLstTemplatesAct As ListBox
+    Friend WithEvents pnlReportFilter As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents pnlAddExisting As System.Windows.Forms.Panel
+
+    Friend WithEvents uiBtnAddTemplate As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents BarButtonItem3 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItem4 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bbDelete As DevExpress.XtraBars.BarButtonItem
+    Private WithEvents StyleControlWhite As DevExpress.XtraBars.BarAndDockingController
+    Friend WithEvents pnlReports As Panel
+End Class

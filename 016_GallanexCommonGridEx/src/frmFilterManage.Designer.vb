@@ -1,0 +1,152 @@
+Imports System.Drawing
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmFilterManage
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmFilterManage))
+        Me.uiChkFilterPanel = New Janus.Windows.EditControls.UICheckBox
+        Me.uiChkFilterRow = New Janus.Windows.EditControls.UICheckBox
+        Me.UiBtnClose = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnDelete = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnSelect = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnSave = New Janus.Windows.EditControls.UIButton
+        Me.uiBtnClear = New Janus.Windows.EditControls.UIButton
+        Me.ListBoxFilters = New Gallanex.Common.Classes.CustomControls.ListBoxGallanex
+        Me.SuspendLayout()
+        '
+        'uiChkFilterPanel
+        '
+        Me.uiChkFilterPanel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiChkFilterPanel.Location = New System.Drawing.Point(12, 321)
+        Me.uiChkFilterPanel.Name = "uiChkFilterPanel"
+        Me.uiChkFilterPanel.Size = New System.Drawing.Size(258, 19)
+        Me.uiChkFilterPanel.TabIndex = 0
+        Me.uiChkFilterPanel.Text = "Show Panel on top of the list"
+        '
+        'uiChkFilterRow
+        '
+        Me.uiChkFilterRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiChkFilterRow.Location = New System.Drawing.Point(276, 321)
+        Me.uiChkFilterRow.Name = "uiChkFilterRow"
+        Me.uiChkFilterRow.Size = New System.Drawing.Size(258, 19)
+        Me.uiChkFilterRow.TabIndex = 1
+        Me.uiChkFilterRow.Text = "Show Filter Row at first position in the list"
+        Me.uiChkFilterRow.Visible = False
+        '
+        'UiBtnClose
+        '
+        Me.UiBtnClose.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.UiBtnClose.Location = New System.Drawing.Point(520, 49)
+        Me.UiBtnClose.Name = "UiBtnClose"
+        Me.UiBtnClose.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnClose.TabIndex = 2
+        Me.UiBtnClose.Text = "&Close"
+        '
+        'UiBtnDelete
+        '
+        Me.UiBtnDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnDelete.Enabled = False
+        Me.UiBtnDelete.Location = New System.Drawing.Point(520, 195)
+        Me.UiBtnDelete.Name = "UiBtnDelete"
+        Me.UiBtnDelete.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnDelete.TabIndex = 5
+        Me.UiBtnDelete.Text = "Remove"
+        '
+        'UiBtnSelect
+        '
+        Me.UiBtnSelect.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnSelect.Location = New System.Drawing.Point(520, 12)
+        Me.UiBtnSelect.Name = "UiBtnSelect"
+        Me.UiBtnSelect.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnSelect.TabIndex = 1
+        Me.UiBtnSelect.Text = "Run"
+        '
+        'UiBtnSave
+        '
+        Me.UiBtnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnSave.Location = New System.Drawing.Point(520, 158)
+        Me.UiBtnSave.Name = "UiBtnSave"
+        Me.UiBtnSave.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnSave.TabIndex = 4
+        Me.UiBtnSave.Text = "Save"
+        '
+        'uiBtnClear
+        '
+        Me.uiBtnClear.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnClear.Location = New System.Drawing.Point(520, 285)
+        Me.uiBtnClear.Name = "uiBtnClear"
+        Me.uiBtnClear.Size = New System.Drawing.Size(100, 30)
+        Me.uiBtnClear.TabIndex = 3
+        Me.uiBtnClear.Text = "Clear Query"
+        '
+        'ListBoxFilters
+        '
+        Me.ListBoxFilters.ACTBindable = True
+        Me.ListBoxFilters.ACTField = Nothing
+        Me.ListBoxFilters.ACTisRemovable = "True"
+        Me.ListBoxFilters.ACTSecurity = ""
+        Me.ListBoxFilters.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ListBoxFilters.BackColor = System.Drawing.Color.White
+        Me.ListBoxFilters.FormattingEnabled = True
+        Me.ListBoxFilters.isEnabled = True
+        Me.ListBoxFilters.isVisible = True
+        Me.ListBoxFilters.Location = New System.Drawing.Point(12, 12)
+        Me.ListBoxFilters.Name = "ListBoxFilters"
+        Me.ListBoxFilters.Size = New System.Drawing.Size(499, 303)
+        Me.ListBoxFilters.TabIndex = 0
+        Me.ListBoxFilters.Tooltip = ""
+        '
+        'frmFilterManage
+        '
+        Me.AcceptButton = Me.UiBtnSelect
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.UiBtnClose
+        Me.ClientSize = New System.Drawing.Size(632, 364)
+        Me.Controls.Add(Me.uiChkFilterPanel)
+        Me.Controls.Add(Me.uiBtnClear)
+        Me.Controls.Add(Me.UiBtnDelete)
+        Me.Controls.Add(Me.UiBtnSelect)
+        Me.Controls.Add(Me.UiBtnSave)
+        Me.Controls.Add(Me.ListBoxFilters)
+        Me.Controls.Add(Me.UiBtnClose)
+        Me.Controls.Add(Me.uiChkFilterRow)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmFilterManage"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Queries"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents uiChkFilterPanel As Janus.Windows.EditControls.UICheckBox
+    Friend WithEvents uiChkFilterRow As Janus.Windows.EditControls.UICheckBox
+    Friend WithEvents UiBtnClose As Janus.Windows.EditControls.UIButton
+    Friend WithEvents ListBoxFilters As Gallanex.Common.Classes.CustomControls.ListBoxGallanex
+    Friend WithEvents UiBtnDelete As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnSelect As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnSave As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnClear As Janus.Windows.EditControls.UIButton
+End Class

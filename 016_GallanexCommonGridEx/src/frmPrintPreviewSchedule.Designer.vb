@@ -1,0 +1,711 @@
+Partial Class frmPrintPreviewSchedule
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents PrintPreviewControl1 As System.Windows.Forms.PrintPreviewControl
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Private WithEvents imlLarge As System.Windows.Forms.ImageList
+    Friend WithEvents Ribbon1 As Janus.Windows.Ribbon.Ribbon
+    Friend WithEvents RibbonTab1 As Janus.Windows.Ribbon.RibbonTab
+    Friend WithEvents RibbonGroup1 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnSave As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnOpen As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup2 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnPrint As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnPageSetup As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup3 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnScale As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnMargins As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnOrientation As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnSize As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup4 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbPreviousPage As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents rbnNextPage As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup5 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnZoom As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup7 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnExportto As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup8 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnEmail As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents RibbonGroup6 As Janus.Windows.Ribbon.RibbonGroup
+    Friend WithEvents rbnClose As Janus.Windows.Ribbon.ButtonCommand
+    Friend WithEvents icons As System.Windows.Forms.ImageList
+    Friend WithEvents cmdRefresh As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdDocumentName As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdFittoPage As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdClose As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdPrint As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdPageSetup As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdTwoPages As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdOnePage As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdZoom100 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdMoveDown As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdMoveUp As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents BottomRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents printPreviewCommands As Janus.Windows.UI.CommandBars.UICommandManager
+    Friend WithEvents TopRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents LeftRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents RightRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents cmdClose1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdSeparator4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdPrint1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdSeparator3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdPageSetup1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdFittoPage1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdSeparator2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdTwoPages1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdOnePage1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdZoom1001 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdSeparator1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdMoveDown1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdMoveUp1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdRefresh1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents cmdDocumentName1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents TopRebar2 As Janus.Windows.UI.CommandBars.UIRebar
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmPrintPreviewSchedule))
+        Me.PrintPreviewControl1 = New System.Windows.Forms.PrintPreviewControl()
+        Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.imlLarge = New System.Windows.Forms.ImageList(Me.components)
+        Me.Ribbon1 = New Janus.Windows.Ribbon.Ribbon()
+        Me.RibbonTab1 = New Janus.Windows.Ribbon.RibbonTab()
+        Me.RibbonGroup1 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnSave = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnOpen = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup2 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnPrint = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnPageSetup = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup3 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnScale = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnMargins = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnOrientation = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnSize = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup4 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbPreviousPage = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.rbnNextPage = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup5 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnZoom = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup7 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnExportto = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup8 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnEmail = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.RibbonGroup6 = New Janus.Windows.Ribbon.RibbonGroup()
+        Me.rbnClose = New Janus.Windows.Ribbon.ButtonCommand()
+        Me.icons = New System.Windows.Forms.ImageList(Me.components)
+        Me.cmdRefresh = New Janus.Windows.UI.CommandBars.UICommand("cmdRefresh")
+        Me.cmdDocumentName = New Janus.Windows.UI.CommandBars.UICommand("cmdDocumentName")
+        Me.cmdFittoPage = New Janus.Windows.UI.CommandBars.UICommand("cmdFittoPage")
+        Me.cmdClose = New Janus.Windows.UI.CommandBars.UICommand("cmdClose")
+        Me.cmdPrint = New Janus.Windows.UI.CommandBars.UICommand("cmdPrint")
+        Me.cmdPageSetup = New Janus.Windows.UI.CommandBars.UICommand("cmdPageSetup")
+        Me.cmdTwoPages = New Janus.Windows.UI.CommandBars.UICommand("cmdTwoPages")
+        Me.cmdOnePage = New Janus.Windows.UI.CommandBars.UICommand("cmdOnePage")
+        Me.cmdZoom100 = New Janus.Windows.UI.CommandBars.UICommand("cmdZoom100")
+        Me.cmdMoveDown = New Janus.Windows.UI.CommandBars.UICommand("cmdMoveDown")
+        Me.cmdMoveUp = New Janus.Windows.UI.CommandBars.UICommand("cmdMoveUp")
+        Me.BottomRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.printPreviewCommands = New Janus.Windows.UI.CommandBars.UICommandManager(Me.components)
+        Me.LeftRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.RightRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.TopRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.cmdClose1 = New Janus.Windows.UI.CommandBars.UICommand("cmdClose")
+        Me.cmdSeparator4 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
+        Me.cmdPrint1 = New Janus.Windows.UI.CommandBars.UICommand("cmdPrint")
+        Me.cmdSeparator3 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
+        Me.cmdPageSetup1 = New Janus.Windows.UI.CommandBars.UICommand("cmdPageSetup")
+        Me.cmdFittoPage1 = New Janus.Windows.UI.CommandBars.UICommand("cmdFittoPage")
+        Me.cmdSeparator2 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
+        Me.cmdTwoPages1 = New Janus.Windows.UI.CommandBars.UICommand("cmdTwoPages")
+        Me.cmdOnePage1 = New Janus.Windows.UI.CommandBars.UICommand("cmdOnePage")
+        Me.cmdZoom1001 = New Janus.Windows.UI.CommandBars.UICommand("cmdZoom100")
+        Me.cmdSeparator1 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
+        Me.cmdMoveDown1 = New Janus.Windows.UI.CommandBars.UICommand("cmdMoveDown")
+        Me.cmdMoveUp1 = New Janus.Windows.UI.CommandBars.UICommand("cmdMoveUp")
+        Me.Separator1 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
+        Me.cmdRefresh1 = New Janus.Windows.UI.CommandBars.UICommand("cmdRefresh")
+        Me.cmdDocumentName1 = New Janus.Windows.UI.CommandBars.UICommand("cmdDocumentName")
+        Me.TopRebar2 = New Janus.Windows.UI.CommandBars.UIRebar()
+        CType(Me.Ribbon1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.printPreviewCommands, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TopRebar2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PrintPreviewControl1
+        '
+        Me.PrintPreviewControl1.AutoZoom = False
+        Me.PrintPreviewControl1.BackColor = System.Drawing.SystemColors.ControlLight
+        Me.PrintPreviewControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PrintPreviewControl1.Location = New System.Drawing.Point(0, 146)
+        Me.PrintPreviewControl1.Name = "PrintPreviewControl1"
+        Me.PrintPreviewControl1.Size = New System.Drawing.Size(948, 423)
+        Me.PrintPreviewControl1.TabIndex = 1
+        Me.PrintPreviewControl1.UseAntiAlias = True
+        Me.PrintPreviewControl1.Zoom = 1
+        '
+        'PrintDialog1
+        '
+        Me.PrintDialog1.AllowSelection = True
+        Me.PrintDialog1.AllowSomePages = True
+        Me.PrintDialog1.PrintToFile = True
+        Me.PrintDialog1.ShowHelp = True
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "")
+        Me.ImageList1.Images.SetKeyName(1, "")
+        Me.ImageList1.Images.SetKeyName(2, "")
+        Me.ImageList1.Images.SetKeyName(3, "")
+        Me.ImageList1.Images.SetKeyName(4, "")
+        Me.ImageList1.Images.SetKeyName(5, "")
+        Me.ImageList1.Images.SetKeyName(6, "")
+        '
+        'imlLarge
+        '
+        Me.imlLarge.ImageStream = CType(resources.GetObject("imlLarge.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlLarge.TransparentColor = System.Drawing.Color.Fuchsia
+        Me.imlLarge.Images.SetKeyName(0, "print_Save.bmp")
+        Me.imlLarge.Images.SetKeyName(1, "print_Open.bmp")
+        Me.imlLarge.Images.SetKeyName(2, "print_PrintPrinter.bmp")
+        Me.imlLarge.Images.SetKeyName(3, "print_Print.bmp")
+        Me.imlLarge.Images.SetKeyName(4, "print_Scale.bmp")
+        Me.imlLarge.Images.SetKeyName(5, "print_Margins.bmp")
+        Me.imlLarge.Images.SetKeyName(6, "print_Orientation.bmp")
+        Me.imlLarge.Images.SetKeyName(7, "print_Size.bmp")
+        Me.imlLarge.Images.SetKeyName(8, "print_FirstPage.bmp")
+        Me.imlLarge.Images.SetKeyName(9, "print_PrevPage.bmp")
+        Me.imlLarge.Images.SetKeyName(10, "print_NextPage.bmp")
+        Me.imlLarge.Images.SetKeyName(11, "print_LastPage.bmp")
+        Me.imlLarge.Images.SetKeyName(12, "Actual Size.ico")
+        Me.imlLarge.Images.SetKeyName(13, "print_Export.bmp")
+        Me.imlLarge.Images.SetKeyName(14, "print_Email.bmp")
+        Me.imlLarge.Images.SetKeyName(15, "Close.ico")
+        '
+        'Ribbon1
+        '
+        Me.Ribbon1.ControlBoxMenu.SuperTipSettings.ImageListProvider = Me.Ribbon1.ControlBoxMenu
+        Me.Ribbon1.ImageList = Me.imlLarge
+        Me.Ribbon1.Location = New System.Drawing.Point(0, 0)
+        Me.Ribbon1.Name = "Ribbon1"
+        Me.Ribbon1.Office2007ColorScheme = Janus.Windows.Ribbon.Office2007ColorScheme.Custom
+        Me.Ribbon1.Office2007CustomColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.Ribbon1.ShowCustomizeButton = False
+        Me.Ribbon1.Size = New System.Drawing.Size(948, 146)
+        Me.Ribbon1.SuperTipComponent.AutoPopDelay = 2000
+        Me.Ribbon1.SuperTipComponent.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Ribbon1.SuperTipComponent.ImageList = Me.imlLarge
+        Me.Ribbon1.TabIndex = 4
+        Me.Ribbon1.Tabs.AddRange(New Janus.Windows.Ribbon.RibbonTab() {Me.RibbonTab1})
+        '
+        'RibbonTab1
+        '
+        Me.RibbonTab1.Groups.AddRange(New Janus.Windows.Ribbon.RibbonGroup() {Me.RibbonGroup1, Me.RibbonGroup2, Me.RibbonGroup3, Me.RibbonGroup4, Me.RibbonGroup5, Me.RibbonGroup7, Me.RibbonGroup8, Me.RibbonGroup6})
+        Me.RibbonTab1.Key = "RibbonTab1"
+        Me.RibbonTab1.Name = "RibbonTab1"
+        Me.RibbonTab1.Text = "Print Preview"
+        '
+        'RibbonGroup1
+        '
+        Me.RibbonGroup1.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnSave, Me.rbnOpen})
+        Me.RibbonGroup1.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup1
+        Me.RibbonGroup1.ImageKey = ""
+        Me.RibbonGroup1.Key = "RibbonGroup1"
+        Me.RibbonGroup1.Name = "RibbonGroup1"
+        Me.RibbonGroup1.SuperTipSettings.ImageListProvider = Me.RibbonGroup1
+        Me.RibbonGroup1.Text = "Document"
+        '
+        'rbnSave
+        '
+        Me.rbnSave.Enabled = False
+        Me.rbnSave.ImageIndex = 0
+        Me.rbnSave.Key = "rbnSave"
+        Me.rbnSave.Name = "rbnSave"
+        Me.rbnSave.SuperTipSettings.ImageListProvider = Me.rbnSave
+        Me.rbnSave.Text = "Save"
+        '
+        'rbnOpen
+        '
+        Me.rbnOpen.Enabled = False
+        Me.rbnOpen.ImageIndex = 1
+        Me.rbnOpen.Key = "rbnOpen"
+        Me.rbnOpen.Name = "rbnOpen"
+        Me.rbnOpen.SuperTipSettings.ImageListProvider = Me.rbnOpen
+        Me.rbnOpen.Text = "Open"
+        '
+        'RibbonGroup2
+        '
+        Me.RibbonGroup2.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnPrint, Me.rbnPageSetup})
+        Me.RibbonGroup2.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup2
+        Me.RibbonGroup2.ImageKey = ""
+        Me.RibbonGroup2.Key = "RibbonGroup2"
+        Me.RibbonGroup2.Name = "RibbonGroup2"
+        Me.RibbonGroup2.SuperTipSettings.ImageListProvider = Me.RibbonGroup2
+        Me.RibbonGroup2.Text = "Print"
+        '
+        'rbnPrint
+        '
+        Me.rbnPrint.ImageIndex = 3
+        Me.rbnPrint.Key = "rbnPrint"
+        Me.rbnPrint.Name = "rbnPrint"
+        Me.rbnPrint.SuperTipSettings.ImageListProvider = Me.rbnPrint
+        Me.rbnPrint.Text = "Print"
+        '
+        'rbnPageSetup
+        '
+        Me.rbnPageSetup.ImageIndex = 2
+        Me.rbnPageSetup.Key = "rbnPageSetp"
+        Me.rbnPageSetup.Name = "rbnPageSetup"
+        Me.rbnPageSetup.SuperTipSettings.ImageListProvider = Me.rbnPageSetup
+        Me.rbnPageSetup.Text = "Setup"
+        '
+        'RibbonGroup3
+        '
+        Me.RibbonGroup3.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnScale, Me.rbnMargins, Me.rbnOrientation, Me.rbnSize})
+        Me.RibbonGroup3.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup3
+        Me.RibbonGroup3.ImageKey = ""
+        Me.RibbonGroup3.Key = "RibbonGroup3"
+        Me.RibbonGroup3.Name = "RibbonGroup3"
+        Me.RibbonGroup3.SuperTipSettings.ImageListProvider = Me.RibbonGroup3
+        Me.RibbonGroup3.Text = "Page Size"
+        '
+        'rbnScale
+        '
+        Me.rbnScale.Enabled = False
+        Me.rbnScale.ImageIndex = 4
+        Me.rbnScale.Key = "rbnScale"
+        Me.rbnScale.Name = "rbnScale"
+        Me.rbnScale.SuperTipSettings.ImageListProvider = Me.rbnScale
+        Me.rbnScale.Text = "Scale"
+        '
+        'rbnMargins
+        '
+        Me.rbnMargins.Enabled = False
+        Me.rbnMargins.ImageIndex = 5
+        Me.rbnMargins.Key = "rbnMargins"
+        Me.rbnMargins.Name = "rbnMargins"
+        Me.rbnMargins.SuperTipSettings.ImageListProvider = Me.rbnMargins
+        Me.rbnMargins.Text = "Margins"
+        '
+        'rbnOrientation
+        '
+        Me.rbnOrientation.ImageIndex = 6
+        Me.rbnOrientation.Key = "rbnOrientation"
+        Me.rbnOrientation.Name = "rbnOrientation"
+        Me.rbnOrientation.SuperTipSettings.ImageListProvider = Me.rbnOrientation
+        Me.rbnOrientation.Text = "Orientation"
+        '
+        'rbnSize
+        '
+        Me.rbnSize.Enabled = False
+        Me.rbnSize.ImageIndex = 7
+        Me.rbnSize.Key = "rbnSize"
+        Me.rbnSize.Name = "rbnSize"
+        Me.rbnSize.SuperTipSettings.ImageListProvider = Me.rbnSize
+        Me.rbnSize.Text = "Size"
+        '
+        'RibbonGroup4
+        '
+        Me.RibbonGroup4.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbPreviousPage, Me.rbnNextPage})
+        Me.RibbonGroup4.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup4
+        Me.RibbonGroup4.ImageKey = ""
+        Me.RibbonGroup4.Key = "RibbonGroup4"
+        Me.RibbonGroup4.Name = "RibbonGroup4"
+        Me.RibbonGroup4.SuperTipSettings.ImageListProvider = Me.RibbonGroup4
+        Me.RibbonGroup4.Text = "Navigation"
+        '
+        'rbPreviousPage
+        '
+        Me.rbPreviousPage.ImageIndex = 9
+        Me.rbPreviousPage.Key = "rbPreviousPage"
+        Me.rbPreviousPage.Name = "rbPreviousPage"
+        Me.rbPreviousPage.SuperTipSettings.ImageListProvider = Me.rbPreviousPage
+        Me.rbPreviousPage.Text = "Previous"
+        '
+        'rbnNextPage
+        '
+        Me.rbnNextPage.ImageIndex = 10
+        Me.rbnNextPage.Key = "rbnNextPage"
+        Me.rbnNextPage.Name = "rbnNextPage"
+        Me.rbnNextPage.SuperTipSettings.ImageListProvider = Me.rbnNextPage
+        Me.rbnNextPage.Text = "Next"
+        '
+        'RibbonGroup5
+        '
+        Me.RibbonGroup5.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnZoom})
+        Me.RibbonGroup5.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup5
+        Me.RibbonGroup5.ImageKey = ""
+        Me.RibbonGroup5.Key = "RibbonGroup5"
+        Me.RibbonGroup5.Name = "RibbonGroup5"
+        Me.RibbonGroup5.SuperTipSettings.ImageListProvider = Me.RibbonGroup5
+        Me.RibbonGroup5.Text = "Zoom"
+        '
+        'rbnZoom
+        '
+        Me.rbnZoom.ImageIndex = 12
+        Me.rbnZoom.Key = "rbnZoom"
+        Me.rbnZoom.Name = "rbnZoom"
+        Me.rbnZoom.SuperTipSettings.ImageListProvider = Me.rbnZoom
+        Me.rbnZoom.Text = "Zoom"
+        '
+        'RibbonGroup7
+        '
+        Me.RibbonGroup7.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnExportto})
+        Me.RibbonGroup7.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup7
+        Me.RibbonGroup7.ImageKey = ""
+        Me.RibbonGroup7.Key = "RibbonGroup7"
+        Me.RibbonGroup7.Name = "RibbonGroup7"
+        Me.RibbonGroup7.SuperTipSettings.ImageListProvider = Me.RibbonGroup7
+        Me.RibbonGroup7.Text = "Export"
+        Me.RibbonGroup7.Visible = False
+        '
+        'rbnExportto
+        '
+        Me.rbnExportto.Enabled = False
+        Me.rbnExportto.ImageIndex = 13
+        Me.rbnExportto.Key = "rbnExportto"
+        Me.rbnExportto.Name = "rbnExportto"
+        Me.rbnExportto.SuperTipSettings.ImageListProvider = Me.rbnExportto
+        Me.rbnExportto.Text = "Export"
+        '
+        'RibbonGroup8
+        '
+        Me.RibbonGroup8.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnEmail})
+        Me.RibbonGroup8.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup8
+        Me.RibbonGroup8.ImageKey = ""
+        Me.RibbonGroup8.Key = "RibbonGroup8"
+        Me.RibbonGroup8.Name = "RibbonGroup8"
+        Me.RibbonGroup8.SuperTipSettings.ImageListProvider = Me.RibbonGroup8
+        Me.RibbonGroup8.Text = "Email"
+        Me.RibbonGroup8.Visible = False
+        '
+        'rbnEmail
+        '
+        Me.rbnEmail.Enabled = False
+        Me.rbnEmail.ImageIndex = 14
+        Me.rbnEmail.Key = "rbnEmail"
+        Me.rbnEmail.Name = "rbnEmail"
+        Me.rbnEmail.SuperTipSettings.ImageListProvider = Me.rbnEmail
+        Me.rbnEmail.Text = "Email"
+        '
+        'RibbonGroup6
+        '
+        Me.RibbonGroup6.Commands.AddRange(New Janus.Windows.Ribbon.CommandBase() {Me.rbnClose})
+        Me.RibbonGroup6.DialogButtonSuperTipSettings.ImageListProvider = Me.RibbonGroup6
+        Me.RibbonGroup6.ImageKey = ""
+        Me.RibbonGroup6.Key = "RibbonGroup6"
+        Me.RibbonGroup6.Name = "RibbonGroup6"
+        Me.RibbonGroup6.SuperTipSettings.ImageListProvider = Me.RibbonGroup6
+        Me.RibbonGroup6.Text = "Group 7"
+        '
+        'rbnClose
+        '
+        Me.rbnClose.ImageIndex = 15
+        Me.rbnClose.Key = "rbnClose"
+        Me.rbnClose.Name = "rbnClose"
+        Me.rbnClose.SuperTipSettings.ImageListProvider = Me.rbnClose
+        Me.rbnClose.Text = "Close"
+        '
+        'icons
+        '
+        Me.icons.ImageStream = CType(resources.GetObject("icons.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.icons.TransparentColor = System.Drawing.Color.Transparent
+        Me.icons.Images.SetKeyName(0, "")
+        Me.icons.Images.SetKeyName(1, "")
+        Me.icons.Images.SetKeyName(2, "")
+        Me.icons.Images.SetKeyName(3, "")
+        Me.icons.Images.SetKeyName(4, "")
+        Me.icons.Images.SetKeyName(5, "")
+        Me.icons.Images.SetKeyName(6, "")
+        '
+        'cmdRefresh
+        '
+        Me.cmdRefresh.Image = CType(resources.GetObject("cmdRefresh.Image"), System.Drawing.Image)
+        Me.cmdRefresh.Key = "cmdRefresh"
+        Me.cmdRefresh.Name = "cmdRefresh"
+        Me.cmdRefresh.Text = "Refresh"
+        '
+        'cmdDocumentName
+        '
+        Me.cmdDocumentName.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
+        Me.cmdDocumentName.CommandType = Janus.Windows.UI.CommandBars.CommandType.TextBoxCommand
+        Me.cmdDocumentName.ControlValue = ""
+        Me.cmdDocumentName.ControlWidth = 150
+        Me.cmdDocumentName.IsEditableControl = Janus.Windows.UI.InheritableBoolean.[True]
+        Me.cmdDocumentName.Key = "cmdDocumentName"
+        Me.cmdDocumentName.Name = "cmdDocumentName"
+        Me.cmdDocumentName.Text = "Document Name"
+        Me.cmdDocumentName.ToolTipText = "Document Name"
+        '
+        'cmdFittoPage
+        '
+        Me.cmdFittoPage.CommandType = Janus.Windows.UI.CommandBars.CommandType.ComboBoxCommand
+        Me.cmdFittoPage.ControlWidth = 120
+        Me.cmdFittoPage.IsEditableControl = Janus.Windows.UI.InheritableBoolean.[True]
+        Me.cmdFittoPage.Key = "cmdFittoPage"
+        Me.cmdFittoPage.Name = "cmdFittoPage"
+        Me.cmdFittoPage.Text = "Fit to Page"
+        Me.cmdFittoPage.ToolTipText = "Columns sizing"
+        '
+        'cmdClose
+        '
+        Me.cmdClose.Key = "cmdClose"
+        Me.cmdClose.Name = "cmdClose"
+        Me.cmdClose.Text = "Close"
+        Me.cmdClose.ToolTipText = "Close Preview"
+        '
+        'cmdPrint
+        '
+        Me.cmdPrint.ImageIndex = 5
+        Me.cmdPrint.Key = "cmdPrint"
+        Me.cmdPrint.Name = "cmdPrint"
+        Me.cmdPrint.Text = "Print"
+        Me.cmdPrint.ToolTipText = "Print"
+        '
+        'cmdPageSetup
+        '
+        Me.cmdPageSetup.ImageIndex = 6
+        Me.cmdPageSetup.Key = "cmdPageSetup"
+        Me.cmdPageSetup.Name = "cmdPageSetup"
+        Me.cmdPageSetup.Text = "Page Setup..."
+        Me.cmdPageSetup.ToolTipText = "Page Setup"
+        '
+        'cmdTwoPages
+        '
+        Me.cmdTwoPages.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdTwoPages.CommandType = Janus.Windows.UI.CommandBars.CommandType.CheckBoxCommand
+        Me.cmdTwoPages.ImageIndex = 4
+        Me.cmdTwoPages.Key = "cmdTwoPages"
+        Me.cmdTwoPages.Name = "cmdTwoPages"
+        Me.cmdTwoPages.Text = "Two Pages"
+        Me.cmdTwoPages.ToolTipText = "Two Pages"
+        '
+        'cmdOnePage
+        '
+        Me.cmdOnePage.Checked = Janus.Windows.UI.InheritableBoolean.[True]
+        Me.cmdOnePage.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdOnePage.CommandType = Janus.Windows.UI.CommandBars.CommandType.CheckBoxCommand
+        Me.cmdOnePage.ImageIndex = 2
+        Me.cmdOnePage.Key = "cmdOnePage"
+        Me.cmdOnePage.Name = "cmdOnePage"
+        Me.cmdOnePage.Text = "One Page"
+        Me.cmdOnePage.ToolTipText = "One Page"
+        '
+        'cmdZoom100
+        '
+        Me.cmdZoom100.Checked = Janus.Windows.UI.InheritableBoolean.[False]
+        Me.cmdZoom100.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdZoom100.CommandType = Janus.Windows.UI.CommandBars.CommandType.CheckBoxCommand
+        Me.cmdZoom100.ImageIndex = 3
+        Me.cmdZoom100.Key = "cmdZoom100"
+        Me.cmdZoom100.Name = "cmdZoom100"
+        Me.cmdZoom100.Text = "Actual Size"
+        Me.cmdZoom100.ToolTipText = "Actual Size"
+        '
+        'cmdMoveDown
+        '
+        Me.cmdMoveDown.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdMoveDown.ImageIndex = 1
+        Me.cmdMoveDown.Key = "cmdMoveDown"
+        Me.cmdMoveDown.Name = "cmdMoveDown"
+        Me.cmdMoveDown.Text = "Page Down"
+        Me.cmdMoveDown.ToolTipText = "Page Down"
+        '
+        'cmdMoveUp
+        '
+        Me.cmdMoveUp.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdMoveUp.ImageIndex = 0
+        Me.cmdMoveUp.Key = "cmdMoveUp"
+        Me.cmdMoveUp.Name = "cmdMoveUp"
+        Me.cmdMoveUp.Text = "Page Up"
+        Me.cmdMoveUp.ToolTipText = "Page Up"
+        '
+        'BottomRebar1
+        '
+        Me.BottomRebar1.CommandManager = Me.printPreviewCommands
+        Me.BottomRebar1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.BottomRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.BottomRebar1.Name = "BottomRebar1"
+        Me.BottomRebar1.Size = New System.Drawing.Size(0, 0)
+        '
+        'printPreviewCommands
+        '
+        Me.printPreviewCommands.BottomRebar = Me.BottomRebar1
+        Me.printPreviewCommands.Commands.AddRange(New Janus.Windows.UI.CommandBars.UICommand() {Me.cmdMoveUp, Me.cmdMoveDown, Me.cmdZoom100, Me.cmdOnePage, Me.cmdTwoPages, Me.cmdPageSetup, Me.cmdPrint, Me.cmdClose, Me.cmdFittoPage, Me.cmdDocumentName, Me.cmdRefresh})
+        Me.printPreviewCommands.ContainerControl = Me
+        Me.printPreviewCommands.Id = New System.Guid("e2e0f92e-194e-4949-9680-5d6b788c72e3")
+        Me.printPreviewCommands.LeftRebar = Me.LeftRebar1
+        Me.printPreviewCommands.RightRebar = Me.RightRebar1
+        Me.printPreviewCommands.TopRebar = Me.TopRebar1
+        '
+        'LeftRebar1
+        '
+        Me.LeftRebar1.CommandManager = Me.printPreviewCommands
+        Me.LeftRebar1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.LeftRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.LeftRebar1.Name = "LeftRebar1"
+        Me.LeftRebar1.Size = New System.Drawing.Size(0, 0)
+        '
+        'RightRebar1
+        '
+        Me.RightRebar1.CommandManager = Me.printPreviewCommands
+        Me.RightRebar1.Dock = System.Windows.Forms.DockStyle.Right
+        Me.RightRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.RightRebar1.Name = "RightRebar1"
+        Me.RightRebar1.Size = New System.Drawing.Size(0, 0)
+        '
+        'TopRebar1
+        '
+        Me.TopRebar1.CommandManager = Me.printPreviewCommands
+        Me.TopRebar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.TopRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.TopRebar1.Name = "TopRebar1"
+        Me.TopRebar1.Size = New System.Drawing.Size(948, 0)
+        '
+        'cmdClose1
+        '
+        Me.cmdClose1.Key = "cmdClose"
+        Me.cmdClose1.Name = "cmdClose1"
+        '
+        'cmdSeparator4
+        '
+        Me.cmdSeparator4.CommandType = Janus.Windows.UI.CommandBars.CommandType.Separator
+        Me.cmdSeparator4.Key = "Separator"
+        Me.cmdSeparator4.Name = "cmdSeparator4"
+        '
+        'cmdPrint1
+        '
+        Me.cmdPrint1.Key = "cmdPrint"
+        Me.cmdPrint1.Name = "cmdPrint1"
+        '
+        'cmdSeparator3
+        '
+        Me.cmdSeparator3.CommandType = Janus.Windows.UI.CommandBars.CommandType.Separator
+        Me.cmdSeparator3.Key = "Separator"
+        Me.cmdSeparator3.Name = "cmdSeparator3"
+        '
+        'cmdPageSetup1
+        '
+        Me.cmdPageSetup1.Key = "cmdPageSetup"
+        Me.cmdPageSetup1.Name = "cmdPageSetup1"
+        '
+        'cmdFittoPage1
+        '
+        Me.cmdFittoPage1.Enabled = Janus.Windows.UI.InheritableBoolean.[False]
+        Me.cmdFittoPage1.Key = "cmdFittoPage"
+        Me.cmdFittoPage1.Name = "cmdFittoPage1"
+        '
+        'cmdSeparator2
+        '
+        Me.cmdSeparator2.CommandType = Janus.Windows.UI.CommandBars.CommandType.Separator
+        Me.cmdSeparator2.Key = "Separator"
+        Me.cmdSeparator2.Name = "cmdSeparator2"
+        '
+        'cmdTwoPages1
+        '
+        Me.cmdTwoPages1.Key = "cmdTwoPages"
+        Me.cmdTwoPages1.Name = "cmdTwoPages1"
+        '
+        'cmdOnePage1
+        '
+        Me.cmdOnePage1.Key = "cmdOnePage"
+        Me.cmdOnePage1.Name = "cmdOnePage1"
+        '
+        'cmdZoom1001
+        '
+        Me.cmdZoom1001.Key = "cmdZoom100"
+        Me.cmdZoom1001.Name = "cmdZoom1001"
+        '
+        'cmdSeparator1
+        '
+        Me.cmdSeparator1.CommandType = Janus.Windows.UI.CommandBars.CommandType.Separator
+        Me.cmdSeparator1.Key = "Separator"
+        Me.cmdSeparator1.Name = "cmdSeparator1"
+        '
+        'cmdMoveDown1
+        '
+        Me.cmdMoveDown1.Key = "cmdMoveDown"
+        Me.cmdMoveDown1.Name = "cmdMoveDown1"
+        '
+        'cmdMoveUp1
+        '
+        Me.cmdMoveUp1.Key = "cmdMoveUp"
+        Me.cmdMoveUp1.Name = "cmdMoveUp1"
+        '
+        'Separator1
+        '
+        Me.Separator1.CommandType = Janus.Windows.UI.CommandBars.CommandType.Separator
+        Me.Separator1.Key = "Separator"
+        Me.Separator1.Name = "Separator1"
+        '
+        'cmdRefresh1
+        '
+        Me.cmdRefresh1.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
+        Me.cmdRefresh1.Key = "cmdRefresh"
+        Me.cmdRefresh1.Name = "cmdRefresh1"
+        '
+        'cmdDocumentName1
+        '
+        Me.cmdDocumentName1.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Text
+        Me.cmdDocumentName1.Key = "cmdDocumentName"
+        Me.cmdDocumentName1.Name = "cmdDocumentName1"
+        Me.cmdDocumentName1.Size = New System.Drawing.Size(250, 32)
+        Me.cmdDocumentName1.Text = "Document Name:"
+        Me.cmdDocumentName1.TextAlignment = Janus.Windows.UI.CommandBars.ContentAlignment.MiddleLeft
+        Me.cmdDocumentName1.TextImageRelation = Janus.Windows.UI.CommandBars.TextImageRelation.ImageAboveText
+        '
+        'TopRebar2
+        '
+        Me.TopRebar2.CommandManager = Me.printPreviewCommands
+        Me.TopRebar2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.TopRebar2.Location = New System.Drawing.Point(0, 0)
+        Me.TopRebar2.Name = "TopRebar2"
+        Me.TopRebar2.Size = New System.Drawing.Size(0, 0)
+        '
+        'frmPrintPreviewSchedule
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(948, 569)
+        Me.Controls.Add(Me.PrintPreviewControl1)
+        Me.Controls.Add(Me.Ribbon1)
+        Me.Controls.Add(Me.TopRebar1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmPrintPreviewSchedule"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Print Preview Schedule"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        CType(Me.Ribbon1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.printPreviewCommands, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TopRebar2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

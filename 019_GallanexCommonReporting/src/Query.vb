@@ -1,0 +1,6 @@
+Partial Class Query
+    Partial Class QueryFileDataTable
+
+    End Class
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmMathFunctionCheck
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class UsrViewCalendar
+    Inherits System.Windows.Forms.UserControl
+
+End Class

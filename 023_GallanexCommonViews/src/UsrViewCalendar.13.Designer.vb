@@ -1,0 +1,6 @@
+Imports Janus.Windows.Schedule
+
+Partial Class UsrViewCalendar
+    Inherits UserControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class UsrViewTaskList
+    Inherits System.Windows.Forms.UserControl
+
+End Class

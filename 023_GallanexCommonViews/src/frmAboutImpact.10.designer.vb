@@ -1,0 +1,63 @@
+Partial Class frmAboutImpact
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    Friend WithEvents uiBtnCancel As System.Windows.Forms.Button
+    Friend WithEvents uiBtnOK As System.Windows.Forms.Button
+    Friend WithEvents uiBtnApply As System.Windows.Forms.Button
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents ImageTab As System.Windows.Forms.ImageList
+    Friend WithEvents imgListBoxes As System.Windows.Forms.ImageList
+    Friend WithEvents imgMenu As System.Windows.Forms.ImageList
+    Friend WithEvents imgButtons As System.Windows.Forms.ImageList
+    Friend WithEvents imgTemplateTypes As System.Windows.Forms.ImageList
+    Friend WithEvents ImageDiagnostics As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListNav As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListGeneric As System.Windows.Forms.ImageList
+    Friend WithEvents imgHistoryButtons As System.Windows.Forms.ImageList
+    Friend WithEvents imgTabIndicatorIcons As System.Windows.Forms.ImageList
+    Friend WithEvents imgTabButtons As System.Windows.Forms.ImageList
+    Friend WithEvents imgTabListNav As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListNav17 As System.Windows.Forms.ImageList
+    Friend WithEvents TabOther As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents TabMath As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents ddRunAll As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents cboMathEntityType As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents UiBtnMathEdit As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnMathColors As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnMathNew As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnMathDelete As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents GridEX_MathFunctions As Janus.Windows.GridEX.GridEX
+    Friend WithEvents TabSmartNotes As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents uiBtnEnableManualNotes As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnModify As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnAdd As Janus.Windows.EditControls.UIButton
+    Friend WithEvents GridExSmartRules As Janus.Windows.GridEX.GridEX
+    Friend WithEvents uiBtnDelete As Janus.Windows.EditControls.UIButton
+    Friend WithEvents TabTabIndicator As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents UiTabViews As Janus.Windows.UI.Tab.UITab
+    Friend WithEvents uitpContacts As Janus.Windows.UI.Tab.UITabPage
+    Friend WithEvents GridEX_TabsContacts As Janus.Windows.GridEX.GridEX
+    Friend WithEvents lblOptionsContacts As System.Windows.Forms.Label
+    Friend WithEvents pnlGenericContacts As System.Windows.Forms.Panel
+    Friend WithEvents radCountAllGenericContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents lblExampleContacts As System.Windows.Forms.Label
+    Friend WithEvents chkOptionIconsContacts As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents pnlAactivityContacts As System.Windows.Forms.Panel
+    Friend WithEvents radActivitiesCountAllContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radActivitiesCountUnclearedContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents chkDisplayGenricCountContacts As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents pnlOpportunityContacts As System.Windows.Forms.Panel
+    Friend WithEvents radOpportunitiesCountAllContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOpportunitiesCountOpenContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionPlusSignContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionYellowCirclesContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionRedCirclesContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionGreenCirclesContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionBlueXContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents radOptionCheckBoxContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlQryContacts As System.Windows.Forms.Panel
+    Friend WithEvents lstQueriesContacts As System.Windows.Forms.CheckedListBox
+    Friend WithEvents btnQueryDeleteContact As Janus.Windows.EditControls.UIButton
+
+End Class

@@ -1,0 +1,62 @@
+Partial Class frmAboutImpact
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+
+    Friend WithEvents TabEnhance As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Panel56 As System.Windows.Forms.Panel
+    Friend WithEvents Panel57 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl39 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Panel60 As System.Windows.Forms.Panel
+    Friend WithEvents Panel61 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl45 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Panel58 As System.Windows.Forms.Panel
+    Friend WithEvents Panel59 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl43 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl42 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cboRadiusDistanceTypeV12 As Janus.Windows.EditControls.UIComboBox
+    Friend WithEvents txtSliderRangeMaxv12 As Gallanex.Common.Classes.CustomControls.TextBoxRounded
+    Friend WithEvents chkNavBarChangePerVoewV12 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkColorizeCountV12 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkDetailTabsEnhancedv12 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents uiBtnTableCreateImportv12 As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnTableCreateTemplatev12 As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnTableCreatev12 As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiBtnManageTablev12 As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnTabEnhance As System.Windows.Forms.Button
+    Friend WithEvents Panel62 As System.Windows.Forms.Panel
+    Friend WithEvents GridEXCustomTablesv12 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents GridEXModulesv12 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents Panel63 As System.Windows.Forms.Panel
+    Friend WithEvents Panel64 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl46 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl47 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkNavBarEnhancedv12 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LabelControl44 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents radOptionOtherContacts As System.Windows.Forms.RadioButton
+    Friend WithEvents btnImageTabContact As Gallanex.Common.UI.ImpactControls.iButton
+    Friend WithEvents ImageListNavImpact12 As System.Windows.Forms.ImageList
+    Friend WithEvents btnImageTask As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageOpp As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageCalender As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageGroup As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageCompany As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents btnImageProducts As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageContact As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageHistory As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents btnImageNotes As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents lbVisible As DevExpress.XtraEditors.ImageListBoxControl
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents btnImageTabCompany As Gallanex.Common.UI.ImpactControls.iButton
+    Friend WithEvents radOptionOtherCompanies As System.Windows.Forms.RadioButton
+    Friend WithEvents btnImageTabGroup As Gallanex.Common.UI.ImpactControls.iButton
+    Friend WithEvents radOptionOtherGroups As System.Windows.Forms.RadioButton
+    Friend WithEvents btnImageTabOpportunity As Gallanex.Common.UI.ImpactControls.iButton
+    Friend WithEvents radOptionOtherOpportunities As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents Panel11 As System.Windows.Forms.Panel
+    Friend WithEvents Panel14 As System.Windows.Forms.Panel
+    Friend WithEvents Panel15 As System.Windows.Forms.Panel
+End Class

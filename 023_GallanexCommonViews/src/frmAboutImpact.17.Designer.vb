@@ -1,0 +1,62 @@
+Partial Class frmAboutImpact
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    Friend WithEvents LabelControl8 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl22 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl20 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents Panel44 As System.Windows.Forms.Panel
+    Private WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Private WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Private WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnTabAutomation As DevExpress.XtraEditors.DropDownButton
+
+    Friend WithEvents TabAutomation As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents pnlAutomation As System.Windows.Forms.Panel
+    Friend WithEvents GridEX_Automation As Janus.Windows.GridEX.GridEX
+    Friend WithEvents UiBtnAutoNew As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnAutoEdit As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnAutoDelete As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiBtnAutoRunNow As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents pnlCountWarnng As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl24 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents TabCampaigns As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents pnlCampaign As System.Windows.Forms.Panel
+    Friend WithEvents UiBtnCampaignRunNow As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents Panel22 As System.Windows.Forms.Panel
+    Friend WithEvents Panel30 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl49 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents GridEX_Campaign As Janus.Windows.GridEX.GridEX
+    Friend WithEvents btnChangeImage As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents IButton4 As Gallanex.Common.UI.ImpactControls.iButton
+    Private WithEvents pictureTopLeftLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents uiBtnUnDeleteRemove As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents uiChkAllShortCutKeys As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TabEmailAssist As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents imgEmail As System.Windows.Forms.ImageList
+    Friend WithEvents btnEmailAssist2 As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents UiChkAutoSync As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents Panel45 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl36 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkGeoUseCurrentLookup As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lstGeocodeInstall As System.Windows.Forms.ListBox
+    Friend WithEvents chkColorLookupColumn As DevExpress.XtraEditors.CheckEdit
+    Private WithEvents edtSearchColor As DevExpress.XtraEditors.ColorPickEdit
+    Friend WithEvents chkGeoActive As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Panel67 As System.Windows.Forms.Panel
+    Friend WithEvents pnlColorRules As System.Windows.Forms.Panel
+    Friend WithEvents picCloudLeft As System.Windows.Forms.PictureBox
+    Friend WithEvents blbCloud As System.Windows.Forms.Label
+    Friend WithEvents picCloudRight As System.Windows.Forms.PictureBox
+    Friend WithEvents btnTabCampaign As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents Panel65 As System.Windows.Forms.Panel
+    Friend WithEvents Panel66 As System.Windows.Forms.Panel
+    Friend WithEvents LabelControl48 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents chkColorLookupAdd As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents chkHideToolbarsv12 As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents UiBtnCampaignNew As DevExpress.XtraEditors.DropDownButton
+End Class

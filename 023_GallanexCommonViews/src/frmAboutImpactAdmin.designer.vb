@@ -1,0 +1,424 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmAboutImpactAdmin
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim GridEXUsers_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAboutImpactAdmin))
+        Dim GridEXModules_DesignTimeLayout As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout()
+        Dim GridEXModules_DesignTimeLayout_Reference_0 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column1.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_1 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column1.ValueList.Item1.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_2 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column2.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_3 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column2.ValueList.Item1.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_4 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column3.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_5 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column3.ValueList.Item1.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_6 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column4.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_7 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column4.ValueList.Item1.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_8 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column5.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_9 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column5.ValueList.Item1.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_10 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column6.ValueList.Item0.Image")
+        Dim GridEXModules_DesignTimeLayout_Reference_11 As Janus.Windows.Common.Layouts.JanusLayoutReference = New Janus.Windows.Common.Layouts.JanusLayoutReference("GridEXLayoutData.RootTable.Columns.Column6.ValueList.Item1.Image")
+        Me.GridEXUsers = New Janus.Windows.GridEX.GridEX()
+        Me.uiBtnAllOninRows = New Gallanex.Common.UI.ImpactControls.iButton()
+        Me.uiBtnAllOffinRow = New Gallanex.Common.UI.ImpactControls.iButton()
+        Me.uiBtnCancel = New Gallanex.Common.UI.ImpactControls.iButton()
+        Me.uiBtnOK = New Gallanex.Common.UI.ImpactControls.iButton()
+        Me.uiNtbApply = New Gallanex.Common.UI.ImpactControls.iButton()
+        Me.GridEXModules = New Janus.Windows.GridEX.GridEX()
+        Me.UiContextMenu1 = New Janus.Windows.UI.CommandBars.UIContextMenu()
+        Me.UiCommandManager1 = New Janus.Windows.UI.CommandBars.UICommandManager(Me.components)
+        Me.BottomRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.mnuFile = New Janus.Windows.UI.CommandBars.UICommand("mnuFile")
+        Me.mnuExit1 = New Janus.Windows.UI.CommandBars.UICommand("mnuExit")
+        Me.mnuExit = New Janus.Windows.UI.CommandBars.UICommand("mnuExit")
+        Me.mnuSelectALL = New Janus.Windows.UI.CommandBars.UICommand("mnuSelectALL")
+        Me.mnuSelectNone = New Janus.Windows.UI.CommandBars.UICommand("mnuSelectNone")
+        Me.LeftRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.RightRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.TopRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
+        Me.mnuSelectNone1 = New Janus.Windows.UI.CommandBars.UICommand("mnuSelectNone")
+        Me.mnuSelectALL1 = New Janus.Windows.UI.CommandBars.UICommand("mnuSelectALL")
+        Me.lblAppMode = New System.Windows.Forms.Label()
+        Me.btnModuleSettings = New DevExpress.XtraEditors.DropDownButton()
+        Me.imgMenu = New System.Windows.Forms.ImageList(Me.components)
+        Me.pnlBottonMaster.SuspendLayout()
+        CType(Me.GridEXUsers, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridEXModules, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.UiContextMenu1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.UiCommandManager1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Controls.Add(Me.uiBtnCancel)
+        Me.pnlBottonMaster.Controls.Add(Me.uiNtbApply)
+        Me.pnlBottonMaster.Controls.Add(Me.uiBtnOK)
+        Me.pnlBottonMaster.Location = New System.Drawing.Point(0, 536)
+        Me.pnlBottonMaster.Size = New System.Drawing.Size(934, 65)
+        '
+        'GridEXUsers
+        '
+        Me.GridEXUsers.AllowCardSizing = False
+        Me.GridEXUsers.AllowColumnDrag = False
+        Me.GridEXUsers.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.GridEXUsers.BackColor = System.Drawing.Color.White
+        Me.GridEXUsers.BorderStyle = Janus.Windows.GridEX.BorderStyle.None
+        Me.GridEXUsers.ColumnAutoResize = True
+        GridEXUsers_DesignTimeLayout.LayoutString = resources.GetString("GridEXUsers_DesignTimeLayout.LayoutString")
+        Me.GridEXUsers.DesignTimeLayout = GridEXUsers_DesignTimeLayout
+        Me.GridEXUsers.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.GridEXUsers.GridLineColor = System.Drawing.SystemColors.ActiveBorder
+        Me.GridEXUsers.GridLines = Janus.Windows.GridEX.GridLines.Horizontal
+        Me.GridEXUsers.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEXUsers.GroupByBoxVisible = False
+        Me.GridEXUsers.HideSelection = Janus.Windows.GridEX.HideSelection.HighlightInactive
+        Me.GridEXUsers.Location = New System.Drawing.Point(12, 12)
+        Me.GridEXUsers.Name = "GridEXUsers"
+        Me.GridEXUsers.OfficeColorScheme = Janus.Windows.GridEX.OfficeColorScheme.Custom
+        Me.GridEXUsers.OfficeCustomColor = System.Drawing.Color.FromArgb(CType(CType(234, Byte), Integer), CType(CType(234, Byte), Integer), CType(CType(234, Byte), Integer))
+        Me.GridEXUsers.RecordNavigator = True
+        Me.GridEXUsers.Size = New System.Drawing.Size(252, 503)
+        Me.GridEXUsers.TabIndex = 124
+        '
+        'uiBtnAllOninRows
+        '
+        Me.uiBtnAllOninRows.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnAllOninRows.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer))
+        Me.uiBtnAllOninRows.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnAllOninRows.Location = New System.Drawing.Point(281, 485)
+        Me.uiBtnAllOninRows.Name = "uiBtnAllOninRows"
+        Me.uiBtnAllOninRows.Size = New System.Drawing.Size(90, 30)
+        Me.uiBtnAllOninRows.TabIndex = 142
+        Me.uiBtnAllOninRows.Text = "Select All"
+        Me.uiBtnAllOninRows.UseVisualStyleBackColor = False
+        '
+        'uiBtnAllOffinRow
+        '
+        Me.uiBtnAllOffinRow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnAllOffinRow.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer))
+        Me.uiBtnAllOffinRow.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnAllOffinRow.Location = New System.Drawing.Point(377, 485)
+        Me.uiBtnAllOffinRow.Name = "uiBtnAllOffinRow"
+        Me.uiBtnAllOffinRow.Size = New System.Drawing.Size(90, 30)
+        Me.uiBtnAllOffinRow.TabIndex = 143
+        Me.uiBtnAllOffinRow.Text = "Select None"
+        Me.uiBtnAllOffinRow.UseVisualStyleBackColor = False
+        '
+        'uiBtnCancel
+        '
+        Me.uiBtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnCancel.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer))
+        Me.uiBtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.uiBtnCancel.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnCancel.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.uiBtnCancel.Location = New System.Drawing.Point(792, 17)
+        Me.uiBtnCancel.Name = "uiBtnCancel"
+        Me.uiBtnCancel.Size = New System.Drawing.Size(130, 36)
+        Me.uiBtnCancel.TabIndex = 125
+        Me.uiBtnCancel.Text = "Cancel"
+        Me.uiBtnCancel.UseVisualStyleBackColor = False
+        '
+        'uiBtnOK
+        '
+        Me.uiBtnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnOK.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer))
+        Me.uiBtnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnOK.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnOK.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.uiBtnOK.Location = New System.Drawing.Point(520, 17)
+        Me.uiBtnOK.Name = "uiBtnOK"
+        Me.uiBtnOK.Size = New System.Drawing.Size(130, 36)
+        Me.uiBtnOK.TabIndex = 156
+        Me.uiBtnOK.Text = "OK"
+        Me.uiBtnOK.UseVisualStyleBackColor = False
+        '
+        'uiNtbApply
+        '
+        Me.uiNtbApply.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiNtbApply.BackColor = System.Drawing.Color.FromArgb(CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer), CType(CType(230, Byte), Integer))
+        Me.uiNtbApply.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiNtbApply.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.uiNtbApply.Location = New System.Drawing.Point(656, 17)
+        Me.uiNtbApply.Name = "uiNtbApply"
+        Me.uiNtbApply.Size = New System.Drawing.Size(130, 36)
+        Me.uiNtbApply.TabIndex = 161
+        Me.uiNtbApply.Text = "Apply"
+        Me.uiNtbApply.UseVisualStyleBackColor = False
+        '
+        'GridEXModules
+        '
+        Me.GridEXModules.AllowCardSizing = False
+        Me.GridEXModules.AllowColumnDrag = False
+        Me.GridEXModules.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEXModules.BackColor = System.Drawing.Color.White
+        Me.GridEXModules.BorderStyle = Janus.Windows.GridEX.BorderStyle.Flat
+        Me.GridEXModules.ColumnAutoResize = True
+        GridEXModules_DesignTimeLayout_Reference_0.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_0.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_1.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_1.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_2.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_2.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_3.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_3.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_4.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_4.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_5.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_5.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_6.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_6.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_7.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_7.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_8.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_8.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_9.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_9.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_10.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_10.Instance"), Object)
+        GridEXModules_DesignTimeLayout_Reference_11.Instance = CType(resources.GetObject("GridEXModules_DesignTimeLayout_Reference_11.Instance"), Object)
+        GridEXModules_DesignTimeLayout.LayoutReferences.AddRange(New Janus.Windows.Common.Layouts.JanusLayoutReference() {GridEXModules_DesignTimeLayout_Reference_0, GridEXModules_DesignTimeLayout_Reference_1, GridEXModules_DesignTimeLayout_Reference_2, GridEXModules_DesignTimeLayout_Reference_3, GridEXModules_DesignTimeLayout_Reference_4, GridEXModules_DesignTimeLayout_Reference_5, GridEXModules_DesignTimeLayout_Reference_6, GridEXModules_DesignTimeLayout_Reference_7, GridEXModules_DesignTimeLayout_Reference_8, GridEXModules_DesignTimeLayout_Reference_9, GridEXModules_DesignTimeLayout_Reference_10, GridEXModules_DesignTimeLayout_Reference_11})
+        GridEXModules_DesignTimeLayout.LayoutString = resources.GetString("GridEXModules_DesignTimeLayout.LayoutString")
+        Me.GridEXModules.DesignTimeLayout = GridEXModules_DesignTimeLayout
+        Me.GridEXModules.EmptyRows = True
+        Me.GridEXModules.Font = New System.Drawing.Font("Verdana", 9.75!)
+        Me.GridEXModules.GridLineColor = System.Drawing.SystemColors.ActiveBorder
+        Me.GridEXModules.GridLines = Janus.Windows.GridEX.GridLines.Horizontal
+        Me.GridEXModules.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEXModules.GroupByBoxVisible = False
+        Me.GridEXModules.HeaderFormatStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(240, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.GridEXModules.HeaderFormatStyle.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.GridEXModules.HeaderFormatStyle.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.GridEXModules.HideSelection = Janus.Windows.GridEX.HideSelection.HighlightInactive
+        Me.GridEXModules.Location = New System.Drawing.Point(283, 12)
+        Me.GridEXModules.Name = "GridEXModules"
+        Me.GridEXModules.OfficeColorScheme = Janus.Windows.GridEX.OfficeColorScheme.Silver
+        Me.GridEXModules.OfficeCustomColor = System.Drawing.Color.FromArgb(CType(CType(190, Byte), Integer), CType(CType(190, Byte), Integer), CType(CType(190, Byte), Integer))
+        Me.GridEXModules.RowFormatStyle.BackColor = System.Drawing.Color.Empty
+        Me.GridEXModules.Size = New System.Drawing.Size(633, 467)
+        Me.GridEXModules.TabIndex = 126
+        '
+        'UiContextMenu1
+        '
+        Me.UiContextMenu1.CommandManager = Me.UiCommandManager1
+        Me.UiContextMenu1.Key = "ContextMenu1"
+        '
+        'UiCommandManager1
+        '
+        Me.UiCommandManager1.BottomRebar = Me.BottomRebar1
+        Me.UiCommandManager1.Commands.AddRange(New Janus.Windows.UI.CommandBars.UICommand() {Me.mnuFile, Me.mnuExit, Me.mnuSelectALL, Me.mnuSelectNone})
+        Me.UiCommandManager1.ContainerControl = Me
+        Me.UiCommandManager1.ContextMenus.AddRange(New Janus.Windows.UI.CommandBars.UIContextMenu() {Me.UiContextMenu1})
+        Me.UiCommandManager1.EditContextMenu.Key = ""
+        Me.UiCommandManager1.Id = New System.Guid("c8385932-d653-4fbc-a969-68e6b566e3eb")
+        Me.UiCommandManager1.LeftRebar = Me.LeftRebar1
+        Me.UiCommandManager1.RightRebar = Me.RightRebar1
+        Me.UiCommandManager1.TopRebar = Me.TopRebar1
+        Me.UiCommandManager1.VisualStyle = Janus.Windows.UI.VisualStyle.Office2007
+        '
+        'BottomRebar1
+        '
+        Me.BottomRebar1.CommandManager = Me.UiCommandManager1
+        Me.BottomRebar1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.BottomRebar1.Location = New System.Drawing.Point(0, 601)
+        Me.BottomRebar1.Name = "BottomRebar1"
+        Me.BottomRebar1.Size = New System.Drawing.Size(934, 0)
+        '
+        'mnuFile
+        '
+        Me.mnuFile.Commands.AddRange(New Janus.Windows.UI.CommandBars.UICommand() {Me.mnuExit1})
+        Me.mnuFile.Key = "mnuFile"
+        Me.mnuFile.Name = "mnuFile"
+        Me.mnuFile.Text = "File"
+        '
+        'mnuExit1
+        '
+        Me.mnuExit1.Key = "mnuExit"
+        Me.mnuExit1.Name = "mnuExit1"
+        '
+        'mnuExit
+        '
+        Me.mnuExit.Key = "mnuExit"
+        Me.mnuExit.Name = "mnuExit"
+        Me.mnuExit.Text = "Exit"
+        '
+        'mnuSelectALL
+        '
+        Me.mnuSelectALL.Key = "mnuSelectALL"
+        Me.mnuSelectALL.Name = "mnuSelectALL"
+        Me.mnuSelectALL.Text = "Select All"
+        '
+        'mnuSelectNone
+        '
+        Me.mnuSelectNone.Key = "mnuSelectNone"
+        Me.mnuSelectNone.Name = "mnuSelectNone"
+        Me.mnuSelectNone.Text = "SelectNone"
+        '
+        'LeftRebar1
+        '
+        Me.LeftRebar1.CommandManager = Me.UiCommandManager1
+        Me.LeftRebar1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.LeftRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.LeftRebar1.Name = "LeftRebar1"
+        Me.LeftRebar1.Size = New System.Drawing.Size(0, 601)
+        '
+        'RightRebar1
+        '
+        Me.RightRebar1.CommandManager = Me.UiCommandManager1
+        Me.RightRebar1.Dock = System.Windows.Forms.DockStyle.Right
+        Me.RightRebar1.Location = New System.Drawing.Point(934, 0)
+        Me.RightRebar1.Name = "RightRebar1"
+        Me.RightRebar1.Size = New System.Drawing.Size(0, 601)
+        '
+        'TopRebar1
+        '
+        Me.TopRebar1.CommandManager = Me.UiCommandManager1
+        Me.TopRebar1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.TopRebar1.Location = New System.Drawing.Point(0, 0)
+        Me.TopRebar1.Name = "TopRebar1"
+        Me.TopRebar1.Size = New System.Drawing.Size(934, 0)
+        '
+        'mnuSelectNone1
+        '
+        Me.mnuSelectNone1.Key = "mnuSelectNone"
+        Me.mnuSelectNone1.Name = "mnuSelectNone1"
+        '
+        'mnuSelectALL1
+        '
+        Me.mnuSelectALL1.Key = "mnuSelectALL"
+        Me.mnuSelectALL1.Name = "mnuSelectALL1"
+        '
+        'lblAppMode
+        '
+        Me.lblAppMode.Font = New System.Drawing.Font("Verdana", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblAppMode.ForeColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.lblAppMode.Location = New System.Drawing.Point(384, 59)
+        Me.lblAppMode.Name = "lblAppMode"
+        Me.lblAppMode.Size = New System.Drawing.Size(300, 220)
+        Me.lblAppMode.TabIndex = 145
+        Me.lblAppMode.Text = "Label1"
+        Me.lblAppMode.Visible = False
+        '
+        'btnModuleSettings
+        '
+        Me.btnModuleSettings.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnModuleSettings.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Show
+        Me.btnModuleSettings.ImageOptions.ImageIndex = 10
+        Me.btnModuleSettings.ImageOptions.ImageList = Me.imgMenu
+        Me.btnModuleSettings.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleLeft
+        Me.btnModuleSettings.Location = New System.Drawing.Point(644, 485)
+        Me.btnModuleSettings.LookAndFeel.SkinName = "Caramel"
+        Me.btnModuleSettings.LookAndFeel.UseDefaultLookAndFeel = False
+        Me.btnModuleSettings.LookAndFeel.UseWindowsXPTheme = True
+        Me.btnModuleSettings.Name = "btnModuleSettings"
+        Me.btnModuleSettings.Padding = New System.Windows.Forms.Padding(10, 0, 0, 0)
+        Me.btnModuleSettings.Size = New System.Drawing.Size(278, 30)
+        Me.btnModuleSettings.TabIndex = 199
+        Me.btnModuleSettings.Text = "Click here to modify the module's settings"
+        Me.btnModuleSettings.Visible = False
+        '
+        'imgMenu
+        '
+        Me.imgMenu.ImageStream = CType(resources.GetObject("imgMenu.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imgMenu.TransparentColor = System.Drawing.Color.Magenta
+        Me.imgMenu.Images.SetKeyName(0, "tb_Chart.png")
+        Me.imgMenu.Images.SetKeyName(1, "tb_Fields.png")
+        Me.imgMenu.Images.SetKeyName(2, "tb_Print.png")
+        Me.imgMenu.Images.SetKeyName(3, "tb_Save.png")
+        Me.imgMenu.Images.SetKeyName(4, "tb_Refresh.png")
+        Me.imgMenu.Images.SetKeyName(5, "open-icon.png")
+        Me.imgMenu.Images.SetKeyName(6, "tb_Toolbar.png")
+        Me.imgMenu.Images.SetKeyName(7, "tb_SidePanelLeft.png")
+        Me.imgMenu.Images.SetKeyName(8, "tb_New.png")
+        Me.imgMenu.Images.SetKeyName(9, "tb_Duplicate.png")
+        Me.imgMenu.Images.SetKeyName(10, "tb_Edit.png")
+        Me.imgMenu.Images.SetKeyName(11, "tb_Design.png")
+        Me.imgMenu.Images.SetKeyName(12, "tb_Pivot.png")
+        Me.imgMenu.Images.SetKeyName(13, "tb_Export.png")
+        Me.imgMenu.Images.SetKeyName(14, "tb_PDF.png")
+        '
+        'frmAboutImpactAdmin
+        '
+        Me.AcceptButton = Me.uiBtnOK
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.White
+        Me.CancelButton = Me.uiBtnCancel
+        Me.ClientSize = New System.Drawing.Size(934, 601)
+        Me.Controls.Add(Me.btnModuleSettings)
+        Me.Controls.Add(Me.GridEXModules)
+        Me.Controls.Add(Me.lblAppMode)
+        Me.Controls.Add(Me.TopRebar1)
+        Me.Controls.Add(Me.GridEXUsers)
+        Me.Controls.Add(Me.uiBtnAllOffinRow)
+        Me.Controls.Add(Me.LeftRebar1)
+        Me.Controls.Add(Me.uiBtnAllOninRows)
+        Me.Controls.Add(Me.RightRebar1)
+        Me.Controls.Add(Me.BottomRebar1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "frmAboutImpactAdmin"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Administrator Panel"
+        Me.Controls.SetChildIndex(Me.BottomRebar1, 0)
+        Me.Controls.SetChildIndex(Me.RightRebar1, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAllOninRows, 0)
+        Me.Controls.SetChildIndex(Me.LeftRebar1, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAllOffinRow, 0)
+        Me.Controls.SetChildIndex(Me.GridEXUsers, 0)
+        Me.Controls.SetChildIndex(Me.TopRebar1, 0)
+        Me.Controls.SetChildIndex(Me.lblAppMode, 0)
+        Me.Controls.SetChildIndex(Me.GridEXModules, 0)
+        Me.Controls.SetChildIndex(Me.pnlBottonMaster, 0)
+        Me.Controls.SetChildIndex(Me.btnModuleSettings, 0)
+        Me.pnlBottonMaster.ResumeLayout(False)
+        CType(Me.GridEXUsers, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridEXModules, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.UiContextMenu1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.UiCommandManager1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.BottomRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LeftRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RightRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.TopRebar1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GridEXUsers As Janus.Windows.GridEX.GridEX
+    Friend WithEvents uiBtnAllOffinRow As UI.ImpactControls.iButton
+    Friend WithEvents uiBtnAllOninRows As UI.ImpactControls.iButton
+    Friend WithEvents uiBtnCancel As UI.ImpactControls.iButton
+    Friend WithEvents uiNtbApply As UI.ImpactControls.iButton
+    Friend WithEvents uiBtnOK As UI.ImpactControls.iButton
+    Friend WithEvents GridEXModules As Janus.Windows.GridEX.GridEX
+    Friend WithEvents UiContextMenu1 As Janus.Windows.UI.CommandBars.UIContextMenu
+    Friend WithEvents UiCommandManager1 As Janus.Windows.UI.CommandBars.UICommandManager
+    Friend WithEvents BottomRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents mnuFile As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuExit1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuExit As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectALL As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectNone As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents TopRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents LeftRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents RightRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents mnuSelectNone1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectALL1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents lblAppMode As System.Windows.Forms.Label
+    Friend WithEvents imgMenu As System.Windows.Forms.ImageList
+    Private WithEvents btnModuleSettings As DevExpress.XtraEditors.DropDownButton
+End Class

@@ -1,0 +1,268 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmSelectContacts
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents GridEX_Avaliable As Janus.Windows.GridEX.GridEX
+    Friend WithEvents GridEX_Selected As Janus.Windows.GridEX.GridEX
+    Friend WithEvents lblAvailable As System.Windows.Forms.Label
+    Friend WithEvents lblSelected As System.Windows.Forms.Label
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents uiBtnOK As System.Windows.Forms.Button
+    Friend WithEvents uiBtnCancel As System.Windows.Forms.Button
+    Friend WithEvents uiBtnremoveAll As System.Windows.Forms.Button
+    Friend WithEvents uiBtnAddAll As System.Windows.Forms.Button
+    Friend WithEvents uiBtnRemove As System.Windows.Forms.Button
+    Friend WithEvents uiBtnAddGroups As System.Windows.Forms.Button
+    Friend WithEvents uichkAllFields As System.Windows.Forms.CheckBox
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim GridEXLayout1 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Dim GridEXLayout2 As Janus.Windows.GridEX.GridEXLayout = New Janus.Windows.GridEX.GridEXLayout
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelectContacts))
+        Me.GridEX_Selected = New Janus.Windows.GridEX.GridEX
+        Me.GridEX_Avaliable = New Janus.Windows.GridEX.GridEX
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.lblSelected = New System.Windows.Forms.Label
+        Me.lblAvailable = New System.Windows.Forms.Label
+        Me.uichkAllFields = New System.Windows.Forms.CheckBox
+        Me.uiBtnOK = New System.Windows.Forms.Button
+        Me.uiBtnCancel = New System.Windows.Forms.Button
+        Me.uiBtnremoveAll = New System.Windows.Forms.Button
+        Me.uiBtnAddGroups = New System.Windows.Forms.Button
+        Me.uiBtnAddAll = New System.Windows.Forms.Button
+        Me.uiBtnRemove = New System.Windows.Forms.Button
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.pnlBottonMaster.SuspendLayout()
+        CType(Me.GridEX_Selected, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridEX_Avaliable, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Controls.Add(Me.uiBtnOK)
+        Me.pnlBottonMaster.Controls.Add(Me.uiBtnCancel)
+        Me.pnlBottonMaster.Controls.Add(Me.uichkAllFields)
+        Me.pnlBottonMaster.Location = New System.Drawing.Point(0, 416)
+        Me.pnlBottonMaster.Size = New System.Drawing.Size(654, 65)
+        '
+        'GridEX_Selected
+        '
+        Me.GridEX_Selected.AllowCardSizing = False
+        Me.GridEX_Selected.AllowColumnDrag = False
+        Me.GridEX_Selected.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX_Selected.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX_Selected.ColumnAutoResize = True
+        GridEXLayout1.LayoutString = "<GridEXLayoutData><RootTable><Key>Smart List</Key><Caption>Smart List</Caption><Gr" & _
+            "oupCondition /></RootTable></GridEXLayoutData>"
+        Me.GridEX_Selected.DesignTimeLayout = GridEXLayout1
+        Me.GridEX_Selected.EmptyRows = True
+        Me.GridEX_Selected.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GridEX_Selected.GridLines = Janus.Windows.GridEX.GridLines.Horizontal
+        Me.GridEX_Selected.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX_Selected.GroupByBoxVisible = False
+        Me.GridEX_Selected.HideSelection = Janus.Windows.GridEX.HideSelection.Never
+        Me.GridEX_Selected.IncrementalSearchMode = Janus.Windows.GridEX.IncrementalSearchMode.StartsWith
+        Me.GridEX_Selected.Location = New System.Drawing.Point(423, 25)
+        Me.GridEX_Selected.Name = "GridEX_Selected"
+        Me.GridEX_Selected.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX_Selected.Size = New System.Drawing.Size(217, 378)
+        Me.GridEX_Selected.TabIndex = 7
+        '
+        'GridEX_Avaliable
+        '
+        Me.GridEX_Avaliable.AllowCardSizing = False
+        Me.GridEX_Avaliable.AllowColumnDrag = False
+        Me.GridEX_Avaliable.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.[False]
+        Me.GridEX_Avaliable.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GridEX_Avaliable.ColumnAutoResize = True
+        GridEXLayout2.LayoutString = resources.GetString("GridEX_Avaliable_DesignTimeLayout.LayoutString")
+        Me.GridEX_Avaliable.DesignTimeLayout = GridEXLayout2
+        Me.GridEX_Avaliable.EmptyRows = True
+        Me.GridEX_Avaliable.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GridEX_Avaliable.FrozenColumns = 1
+        Me.GridEX_Avaliable.GridLines = Janus.Windows.GridEX.GridLines.Horizontal
+        Me.GridEX_Avaliable.GridLineStyle = Janus.Windows.GridEX.GridLineStyle.Solid
+        Me.GridEX_Avaliable.GroupByBoxVisible = False
+        Me.GridEX_Avaliable.HideSelection = Janus.Windows.GridEX.HideSelection.Never
+        Me.GridEX_Avaliable.ImageList = Me.ImageList1
+        Me.GridEX_Avaliable.IncrementalSearchMode = Janus.Windows.GridEX.IncrementalSearchMode.StartsWith
+        Me.GridEX_Avaliable.Location = New System.Drawing.Point(9, 25)
+        Me.GridEX_Avaliable.Name = "GridEX_Avaliable"
+        Me.GridEX_Avaliable.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection
+        Me.GridEX_Avaliable.Size = New System.Drawing.Size(357, 141)
+        Me.GridEX_Avaliable.TabIndex = 0
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Magenta
+        Me.ImageList1.Images.SetKeyName(0, "ACT_Users.bmp")
+        '
+        'lblSelected
+        '
+        Me.lblSelected.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblSelected.AutoSize = True
+        Me.lblSelected.Location = New System.Drawing.Point(421, 9)
+        Me.lblSelected.Name = "lblSelected"
+        Me.lblSelected.Size = New System.Drawing.Size(48, 13)
+        Me.lblSelected.TabIndex = 9
+        Me.lblSelected.Text = "Selected"
+        '
+        'lblAvailable
+        '
+        Me.lblAvailable.AutoSize = True
+        Me.lblAvailable.Location = New System.Drawing.Point(9, 9)
+        Me.lblAvailable.Name = "lblAvailable"
+        Me.lblAvailable.Size = New System.Drawing.Size(50, 13)
+        Me.lblAvailable.TabIndex = 8
+        Me.lblAvailable.Text = "Available"
+        '
+        'uichkAllFields
+        '
+        Me.uichkAllFields.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.uichkAllFields.AutoCheck = False
+        Me.uichkAllFields.AutoSize = True
+        Me.uichkAllFields.BackColor = System.Drawing.Color.White
+        Me.uichkAllFields.Location = New System.Drawing.Point(12, 28)
+        Me.uichkAllFields.Name = "uichkAllFields"
+        Me.uichkAllFields.Size = New System.Drawing.Size(104, 17)
+        Me.uichkAllFields.TabIndex = 3
+        Me.uichkAllFields.Text = "Display All Fields"
+        Me.uichkAllFields.UseVisualStyleBackColor = False
+        '
+        'uiBtnOK
+        '
+        Me.uiBtnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnOK.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnOK.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.uiBtnOK.Location = New System.Drawing.Point(372, 17)
+        Me.uiBtnOK.Name = "uiBtnOK"
+        Me.uiBtnOK.Size = New System.Drawing.Size(130, 36)
+        Me.uiBtnOK.TabIndex = 1
+        Me.uiBtnOK.Text = "&OK"
+        Me.uiBtnOK.UseVisualStyleBackColor = True
+        '
+        'uiBtnCancel
+        '
+        Me.uiBtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.uiBtnCancel.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnCancel.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.uiBtnCancel.Location = New System.Drawing.Point(512, 17)
+        Me.uiBtnCancel.Name = "uiBtnCancel"
+        Me.uiBtnCancel.Size = New System.Drawing.Size(130, 36)
+        Me.uiBtnCancel.TabIndex = 2
+        Me.uiBtnCancel.Text = "Cancel"
+        Me.uiBtnCancel.UseVisualStyleBackColor = True
+        '
+        'uiBtnremoveAll
+        '
+        Me.uiBtnremoveAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnremoveAll.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnremoveAll.Location = New System.Drawing.Point(372, 177)
+        Me.uiBtnremoveAll.Name = "uiBtnremoveAll"
+        Me.uiBtnremoveAll.Size = New System.Drawing.Size(45, 26)
+        Me.uiBtnremoveAll.TabIndex = 6
+        Me.uiBtnremoveAll.Text = "<<"
+        Me.uiBtnremoveAll.UseVisualStyleBackColor = True
+        '
+        'uiBtnAddGroups
+        '
+        Me.uiBtnAddGroups.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnAddGroups.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnAddGroups.Location = New System.Drawing.Point(372, 57)
+        Me.uiBtnAddGroups.Name = "uiBtnAddGroups"
+        Me.uiBtnAddGroups.Size = New System.Drawing.Size(45, 26)
+        Me.uiBtnAddGroups.TabIndex = 3
+        Me.uiBtnAddGroups.Text = ">"
+        Me.uiBtnAddGroups.UseVisualStyleBackColor = True
+        '
+        'uiBtnAddAll
+        '
+        Me.uiBtnAddAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnAddAll.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnAddAll.Location = New System.Drawing.Point(372, 145)
+        Me.uiBtnAddAll.Name = "uiBtnAddAll"
+        Me.uiBtnAddAll.Size = New System.Drawing.Size(45, 26)
+        Me.uiBtnAddAll.TabIndex = 5
+        Me.uiBtnAddAll.Text = ">>"
+        Me.uiBtnAddAll.UseVisualStyleBackColor = True
+        '
+        'uiBtnRemove
+        '
+        Me.uiBtnRemove.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnRemove.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnRemove.Location = New System.Drawing.Point(372, 89)
+        Me.uiBtnRemove.Name = "uiBtnRemove"
+        Me.uiBtnRemove.Size = New System.Drawing.Size(45, 26)
+        Me.uiBtnRemove.TabIndex = 4
+        Me.uiBtnRemove.Text = "<"
+        Me.uiBtnRemove.UseVisualStyleBackColor = True
+        '
+        'Panel1
+        '
+        Me.Panel1.Location = New System.Drawing.Point(12, 148)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(354, 255)
+        Me.Panel1.TabIndex = 10
+        '
+        'frmSelectContacts
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(654, 481)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.GridEX_Selected)
+        Me.Controls.Add(Me.GridEX_Avaliable)
+        Me.Controls.Add(Me.uiBtnremoveAll)
+        Me.Controls.Add(Me.uiBtnAddGroups)
+        Me.Controls.Add(Me.lblAvailable)
+        Me.Controls.Add(Me.uiBtnAddAll)
+        Me.Controls.Add(Me.lblSelected)
+        Me.Controls.Add(Me.uiBtnRemove)
+        Me.Name = "frmSelectContacts"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Select Groups/Companies"
+        Me.Controls.SetChildIndex(Me.uiBtnRemove, 0)
+        Me.Controls.SetChildIndex(Me.lblSelected, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAddAll, 0)
+        Me.Controls.SetChildIndex(Me.lblAvailable, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAddGroups, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnremoveAll, 0)
+        Me.Controls.SetChildIndex(Me.GridEX_Avaliable, 0)
+        Me.Controls.SetChildIndex(Me.GridEX_Selected, 0)
+        Me.Controls.SetChildIndex(Me.Panel1, 0)
+        Me.Controls.SetChildIndex(Me.pnlBottonMaster, 0)
+        Me.pnlBottonMaster.ResumeLayout(False)
+        Me.pnlBottonMaster.PerformLayout()
+        CType(Me.GridEX_Selected, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridEX_Avaliable, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class

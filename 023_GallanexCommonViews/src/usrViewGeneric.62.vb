@@ -1,0 +1,522 @@
+Option Compare Binary
+Option Explicit On
+Imports System.Runtime.InteropServices
+Imports System.Drawing.Printing
+Imports Act.Framework
+Imports Act.Framework.Events
+Imports Act.Framework.Activities
+Imports Act.Framework.ActFramework
+Imports Act.Framework.CustomEntities
+Imports Act.Framework.MutableEntities
+Imports Act.Framework.Contacts
+Imports Act.Framework.Opportunities
+Imports Act.Framework.Groups
+Imports Act.UI
+Imports Janus.Windows.GridEX
+Imports Janus.Windows.GridEX.EditControls
+Imports DevComponents.DotNetBar
+Imports System.Threading
+Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.GridEx
+Imports Gallanex.Common.Classes
+Imports Gallanex.Common.Classes.ACT
+Imports Gallanex.Common.DocEngine
+Imports Gallanex.Common.Classes.ACTData
+Imports Gallanex.Common.WebService
+
+Partial Public Class usrViewGeneric
+    Inherits System.Windows.Forms.UserControl
+
+
+#Region "Open Activity Parent"
+
+
+    ''' <summary>
+    ''' Opens the parent of the grid's current row in the sub-entity editor. Activities are
+    ''' matched to their project sub-entity, and other records carry the parent's ID and entity
+    ''' name in the ParentEntityID and ParentEntityName fields.
+    ''' </summary>
+    Private Sub OpenParent()
+        Try
+            If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+                MessageBox.Show("Please select a row from the list.                                  ", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+                Exit Sub
+            End If
+
+            Dim strParentID As String = String.Empty
+            Dim strParentName As String = String.Empty
+            Dim entMgr As CustomSubEntityManager(Of CustomSubEntityGallanex)
+            Dim ceParent As CustomSubEntityGallanex
+
+
+            If HostTableName = ACTTableName.Activity Then
+                Dim actSelected As Activity = Nothing
+                ' GetRow with no argument returns the current row, so only one record is
+                ' opened even when several are selected.
+                actSelected = GetActivity(usrGridExGeneric.GridEX.GetRow)
+
+                Dim project As CustomSubEntityGallanex = CustomSubEntityRelations.getProjectSubEntity(HostApplication, Me.HostFramework, EntityDataMode, EntityManagerProject, EntityManagerRelation, actSelected)
+
+                If Not project Is Nothing Then
+                    System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+                    Gallanex.Common.Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, Me.HostFramework, Me.EntityViewMode, EntityTabMode, project, Nothing, EntityManagerProject)
+                Else
+                    MessageBox.Show("This activity is not attached to a " + EntityManagerProject.ManagedEntity.DisplayName, "I-Tasks/Activities", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            Else
+                Dim cePrimary As CustomSubEntityGallanex = GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow)
+                ' Rows that do not resolve to a sub-entity end here without a message.
+                If cePrimary Is Nothing Then Exit Sub
+
+                If CType(Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager), MutableEntityFieldDescriptor).GetValue(cePrimary) Is Nothing = False Then
+                    strParentID = (CType(Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager), MutableEntityFieldDescriptor).GetValue(cePrimary)).ToString
+                End If
+
+                If CType(Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager), MutableEntityFieldDescriptor).GetValue(cePrimary) Is Nothing = False Then
+                    strParentName = CType(CType(Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager), MutableEntityFieldDescriptor).GetValue(cePrimary), String)
+                End If
+
+                ' Both values are needed: the name picks the entity manager and the ID finds
+                ' the record in it. If either is blank, the user is told there is no parent.
+                If strParentID = String.Empty Or strParentName = String.Empty Then
+                    MessageBox.Show("This record is not attached to a parent.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Else
+                    entMgr = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, strParentName)
+                    ' New Guid throws on a value that is not a GUID, and the Catch below only
+                    ' logs it, so the user sees no message. There is also no message when the
+                    ' parent record is not found.
+                    ceParent = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(strParentID), entMgr)
+                    If Not ceParent Is Nothing Then
+                        Gallanex.Common.Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, Me.HostFramework, EntityViewMode, EntityTabMode, ceParent, Nothing, entMgr)
+                    End If
+
+                End If
+            End If
+        Catch ex As Exception
+            ' Errors are logged and not shown, so the method always returns normally.
+            Call LogError.Write(ex, "OpenParent")
+        End Try
+    End Sub
+
+#End Region
+
+
+#Region "Lookup Contacts Based ONLY On Selection"
+
+    ''' <summary>
+    ''' Collects the IDs of history rows, either the selected ones or every record row in the
+    ''' grid, and returns their linked contacts. Returns Nothing after logging any exception,
+    ''' and LookupContacts then reports that no contacts are attached.
+    ''' </summary>
+    Public ReadOnly Property HistoryLookupContacts(ByVal OnlySelected As Boolean) As ContactList
+        Get
+            Try
+                If OnlySelected = True Then
+
+                    Dim intSelTotal As Integer = 0
+                    Dim item As GridEXSelectedItem
+                    Dim row As GridEXRow
+
+                    For Each item In usrGridExGeneric.GridEX.SelectedItems
+                        'Check if a group row on a sub-group level - if not no items will be selected
+                        row = item.GetRow
+                        If row.RowType = RowType.Record Then
+                            intSelTotal = intSelTotal + 1
+                        End If
+                    Next
+
+                    ' Two passes over the selection. The first counts only record rows so the
+                    ' array can be sized, and the second fills it. Group rows are skipped in
+                    ' both passes, so the fill index stays in step with the count.
+                    Dim arHistory(intSelTotal) As Guid
+                    Dim intRecord As Integer = 0
+                    For Each item In usrGridExGeneric.GridEX.SelectedItems
+                        row = item.GetRow
+                        If row.RowType = RowType.Record Then
+                            arHistory(intRecord) = GetHistory(row).ID
+
+                            intRecord = intRecord + 1
+                        End If
+                    Next
+
+                    HistoryLookupContacts = Gallanex.Common.Classes.Histories.GetContactListByIDs(HostFramework, Nothing, arHistory)
+
+                Else
+
+                    Dim intSelTotal As Integer = 0
+                    Dim row As GridEXRow
+
+                    ' With OnlySelected False, every record row the grid reports in RowCount
+                    ' is used, whatever is selected.
+                    For intCnt As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
+                        row = usrGridExGeneric.GridEX.GetRow(intCnt)
+                        If row.RowType = RowType.Record Then
+                            intSelTotal = intSelTotal + 1
+                        End If
+                    Next
+
+                    Dim arHistory(intSelTotal) As Guid
+                    Dim intRecord As Integer = 0
+                    For intCnt As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
+                        row = usrGridExGeneric.GridEX.GetRow(intCnt)
+                        If row.RowType = RowType.Record Then
+                            arHistory(intRecord) = GetHistory(row).ID
+                            intRecord = intRecord + 1
+                        End If
+                    Next
+
+                    HistoryLookupContacts = Gallanex.Common.Classes.Histories.GetContactListByIDs(HostFramework, Nothing, arHistory)
+                End If
+            Catch ex As System.Exception
+                Call LogError.Write(ex, "GetContactList:GridEx")
+                Return Nothing
+            End Try
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Same pattern as HistoryLookupContacts, for note rows. It also returns Nothing after
+    ''' logging an exception.
+    ''' </summary>
+    Public ReadOnly Property NotesLookupContacts(ByVal OnlySelected As Boolean) As ContactList
+        Get
+            Try
+                If OnlySelected = True Then
+
+                    Dim intSelTotal As Integer = 0
+                    Dim item As GridEXSelectedItem
+                    Dim row As GridEXRow
+
+                    For Each item In usrGridExGeneric.GridEX.SelectedItems
+                        'Check if a group row on a sub-group level - if not no items will be selected
+                        row = item.GetRow
+                        If row.RowType = RowType.Record Then
+                            intSelTotal = intSelTotal + 1
+                        End If
+                    Next
+
+                    Dim arNote(intSelTotal) As Guid
+                    Dim intRecord As Integer = 0
+                    For Each item In usrGridExGeneric.GridEX.SelectedItems
+                        row = item.GetRow
+                        If row.RowType = RowType.Record Then
+                            arNote(intRecord) = GetNote(row).ID
+                            intRecord = intRecord + 1
+                        End If
+                    Next
+
+                    NotesLookupContacts = Gallanex.Common.Classes.Notes.GetContactListByIDs(HostFramework, Nothing, arNote)
+
+                Else
+
+                    Dim intSelTotal As Integer = 0
+                    Dim row As GridEXRow
+
+                    For intCnt As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
+                        row = usrGridExGeneric.GridEX.GetRow(intCnt)
+                        If row.RowType = RowType.Record Then
+                            intSelTotal = intSelTotal + 1
+                        End If
+                    Next
+
+                    Dim arNote(intSelTotal) As Guid
+                    Dim intRecord As Integer = 0
+                    For intCnt As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
+                        row = usrGridExGeneric.GridEX.GetRow(intCnt)
+                        If row.RowType = RowType.Record Then
+                            arNote(intRecord) = GetContact(row).ID
+                            intRecord = intRecord + 1
+                        End If
+                    Next
+
+                    NotesLookupContacts = Gallanex.Common.Classes.Notes.GetContactListByIDs(HostFramework, Nothing, arNote)
+                End If
+            Catch ex As System.Exception
+                Call LogError.Write(ex, "GetContactList:GridEx")
+                Return Nothing
+            End Try
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Finds the contacts linked to the grid rows for the current table and shows them in the
+    ''' host. One result opens its detail view, and several open a list view. ReverseLookup asks
+    ''' for the contacts not attached instead.
+    ''' </summary>
+    Private Sub LookupContacts(ByVal OnlySelected As Boolean, ByVal ReverseLookup As Boolean, ByVal DisplayWarning As Boolean)
+        Try
+            If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+                MessageBox.Show("Please select a row from the list.                                  ", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+                Exit Sub
+            End If
+
+            If DisplayWarning Then
+
+                Dim strWarning As String = String.Empty
+                Dim strFindType As String = "Contacts"
+                If Preferences.GetValue("RenameViewsSwitch") = "TRUE" Then
+                    If Preferences.GetValue("RenameViewsSwitch") = "TRUE" Then
+                        strFindType = Preferences.GetValue("ACT.Entity.Contact.Text") + "(s)"
+                    Else
+                        strFindType = CStr(CDbl("Contact(s)"))
+                    End If
+                End If
+                If ReverseLookup = True Then
+                    strFindType = strFindType + " NOT"
+                End If
+
+                ' Contacts prompt only from 100 selected rows up. From 1 to 99 rows there is
+                ' no prompt, and 100–249, 250–499 and 500 or more each get a longer estimate.
+                ' The count is SelectedItems, so selected group rows add to it too.
+                If usrGridExGeneric.GridEX.SelectedItems.Count = 1 Then
+                    strWarning = String.Empty
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 25 Then
+                    strWarning = String.Empty
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 100 Then
+                    strWarning = String.Empty
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 250 Then
+                    strWarning = "This lookup may take a minute or two to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 500 Then
+                    strWarning = "This lookup may take several minute to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                Else
+                    strWarning = "This lookup may take several minutes to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                End If
+
+                If strWarning <> String.Empty Then
+                    ' Button1 is Yes, so pressing Enter continues the lookup. Only No cancels
+                    ' it, and the grid selection is then left as it is.
+                    If MessageBox.Show(strWarning + ChrW(13) + ChrW(13) + "Do you want to continue?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.No Then
+                        Exit Sub
+                    End If
+                End If
+            End If
+
+            ' The wait cursor lasts only until the UI next processes messages, so it covers
+            ' the lookup but not the dialogs that follow.
+            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+
+            Dim lstContacts As Act.Framework.Contacts.ContactList = Nothing
+
+            ' Each table type has its own way of collecting linked contacts. Any table not
+            ' listed is treated as a custom sub-entity.
+            Select Case HostTableName
+                Case ACTTableName.Contact
+                    lstContacts = GetContactListSelected(True)
+                Case ACTTableName.Company
+                    lstContacts = Gallanex.Common.Classes.Companies.GetContacts(HostFramework, GetCompanyListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.Group
+                    lstContacts = Gallanex.Common.Classes.Groups.GetContacts(HostFramework, GetGroupListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.Opportunity, ACTTableName.Lead
+                    lstContacts = Gallanex.Common.Classes.Opportunities.GetContacts(HostFramework, GetOpportunityListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.Activity
+                    lstContacts = Gallanex.Common.Classes.Activities.GetContacts(HostFramework, GetActivityListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.History
+                    lstContacts = HistoryLookupContacts(OnlySelected)
+                Case ACTTableName.Notes
+                    lstContacts = NotesLookupContacts(OnlySelected)
+
+
+                Case Else
+                    lstContacts = Gallanex.Common.Classes.CustomSubEntity.GetContacts(HostFramework, GetCustomSubEntityList(OnlySelected), ReverseLookup)
+            End Select
+
+            ' When the lookup comes back empty for an activity, it falls back to the contacts
+            ' of the activity in the current row only, not the whole selection. A Nothing
+            ' result skips this block and reaches the Else below, which still tells the user
+            ' nothing was found.
+            If Not lstContacts Is Nothing Then
+                If lstContacts.Count = 0 Then
+                    If HostTableName = ACTTableName.Activity Then
+                        Dim actSelected As Activity = GetActivity(usrGridExGeneric.GridEX.GetRow)
+                        If Not actSelected Is Nothing Then
+                            lstContacts = Gallanex.Common.Classes.Activities.GetCurrentContacts(HostApplication, HostFramework, actSelected.ActivityContacts, False)
+                        End If
+                    End If
+                End If
+                ' Checked again after the fallback, since the activity's own contacts may also
+                ' be empty.
+                If lstContacts.Count = 0 Then
+                    Dim strMsg As String = String.Empty
+                    If ReverseLookup = True Then
+                        If Preferences.GetValue("RenameViewsSwitch") = "TRUE" Then
+                            strMsg = "No " + Preferences.GetValue("ACT.Entity.Contact.Text") + "(s) not-attached."
+                        Else
+                            strMsg = "No Contacts(s) not-attached."
+                        End If
+
+                        MessageBox.Show(strMsg, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        If Preferences.GetValue("RenameViewsSwitch") = "TRUE" Then
+                            strMsg = "No " + Preferences.GetValue("ACT.Entity.Contact.Text") + "(s) attached."
+                        Else
+                            strMsg = "No Contacts(s) attached."
+                        End If
+
+                        MessageBox.Show(strMsg, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
+                ElseIf lstContacts.Count = 1 Then
+                    ' Host handlers are detached while this control drives the host's
+                    ' navigation and reattached once it is done, so they are off only for the
+                    ' ShowContact call and the view switch below.
+                    RemoveHostAppplicationHandlers()
+                    HostApplication.UIContactManager.ShowContact(lstContacts.Item(0))
+                    If Not ImpactforACT Is Nothing Then
+                        ImpactforACT.ShowViewACT()
+                        ImpactforACT.ChangeSelectedTableIndex("Act.UI.IContactDetailView")
+                    End If
+                    AddHostAppplicationHandlers()
+                Else
+                    For Each conItem As Contact In lstContacts
+                        ' Every returned contact is tagged before the lookup call, so the
+                        ' whole list arrives marked as selected in LookupContactsSelected.
+                        lstContacts.TaggedEntities.Add(conItem.ID)
+                    Next
+
+                    If ImpactforACT Is Nothing Then
+                        ' The lookup reuses the sort criteria of the host's current contact
+                        ' list, so the list shown keeps the user's present sort order.
+                        HostApplication.UILookupManager.LookupContactsSelected(HostApplication.ApplicationState.CurrentContactList.SortCriteria, lstContacts)
+                        HostApplication.UIContactManager.ShowListView()
+                    Else
+                        HostApplication.UILookupManager.LookupContactsSelected(HostApplication.ApplicationState.CurrentContactList.SortCriteria, lstContacts)
+                        HostApplication.UIContactManager.ShowListView()
+                        If Not ImpactforACT Is Nothing Then
+                            ImpactforACT.ShowViewACT()
+                            ImpactforACT.ChangeSelectedTableIndex("Act.UI.IContactDetailView")
+                        End If
+                    End If
+                End If
+            Else
+                If ReverseLookup = True Then
+                    MessageBox.Show("No " + Preferences.GetValue("ACT.Entity.Contact.Text") + "(s) not-attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Else
+                    MessageBox.Show("No " + Preferences.GetValue("ACT.Entity.Contact.Text") + "(s) attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            End If
+
+            ' The selection is cleared after every completed lookup, including one that found
+            ' nothing. It is kept when the user cancels at the warning or when an exception is
+            ' logged.
+            GridEXSelectNone(usrGridExGeneric.GridEX)
+        Catch ex As Exception
+            Call LogError.Write(ex, "LookupContacts")
+        End Try
+    End Sub
+
+
+#End Region
+
+#Region "Lookup Companies Based ONLY On Selection"
+
+    ''' <summary>
+    ''' Same flow as LookupContacts, for companies. One result opens the company detail view,
+    ''' and several replace the host's current company list.
+    ''' </summary>
+    Private Sub LookupCompanies(ByVal OnlySelected As Boolean, ByVal ReverseLookup As Boolean, ByVal DisplayWarning As Boolean)
+        Try
+            If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+                MessageBox.Show("Please select a row from the list.                                  ", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+                Exit Sub
+            End If
+
+            If DisplayWarning Then
+
+                Dim strWarning As String = String.Empty
+                Dim strFindType As String = Preferences.GetValue("ACT.Entity.Company.Text") + "(s)"
+                If ReverseLookup = True Then
+                    strFindType = strFindType + " NOT"
+                End If
+
+                ' Companies prompt for any multi-row selection; only a single selected row
+                ' skips the dialog. For example, 1,234 rows fall in the last band, and
+                ' ToString("n0") shows the count with group separators, as "1,234" in an
+                ' English culture.
+                If usrGridExGeneric.GridEX.SelectedItems.Count = 1 Then
+                    strWarning = String.Empty
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 25 Then
+                    strWarning = "This lookup will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 100 Then
+                    strWarning = "This lookup may take up to a minute to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 250 Then
+                    strWarning = "This lookup may take a minute or two to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                ElseIf usrGridExGeneric.GridEX.SelectedItems.Count < 500 Then
+                    strWarning = "This lookup may take several minute to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                Else
+                    strWarning = "This lookup may take 10+ minutes to complete. It will return a list of all the " + strFindType + " attached to the " + usrGridExGeneric.GridEX.SelectedItems.Count.ToString("n0") + " selected rows."
+                End If
+
+                If strWarning <> String.Empty Then
+                    If MessageBox.Show(strWarning + ChrW(13) + ChrW(13) + "Do you want to continue?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.No Then
+                        Exit Sub
+                    End If
+                End If
+            End If
+
+            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+
+            Dim lstCompanies As Act.Framework.Companies.CompanyList = Nothing
+            Select Case HostTableName
+                Case ACTTableName.Contact
+                    lstCompanies = Gallanex.Common.Classes.Contacts.GetCompanies(HostFramework, GetContactListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.Company
+                    lstCompanies = GetCompanyListSelected(True)
+                Case ACTTableName.Group
+                Case ACTTableName.Opportunity, ACTTableName.Lead
+                    lstCompanies = Gallanex.Common.Classes.Opportunities.GetCompanies(HostFramework, GetOpportunityListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.Activity
+                    lstCompanies = Gallanex.Common.Classes.Activities.GetCompanies(HostFramework, GetActivityListSelected(OnlySelected), ReverseLookup)
+                Case ACTTableName.History
+                    ' History and Notes pass only the current row's record, whatever
+                    ' OnlySelected is.
+                    lstCompanies = Gallanex.Common.Classes.Histories.GetCompanies(HostFramework, GetHistory(usrGridExGeneric.GridEX.GetRow), ReverseLookup)
+                Case ACTTableName.Notes
+                    lstCompanies = Gallanex.Common.Classes.Notes.GetCompanies(HostFramework, GetNote(usrGridExGeneric.GridEX.GetRow), ReverseLookup)
+
+                Case Else
+                    lstCompanies = Gallanex.Common.Classes.CustomSubEntity.GetCompanies(HostFramework, GetCustomSubEntityList(OnlySelected), ReverseLookup)
+            End Select
+            If Not lstCompanies Is Nothing Then
+
+                If lstCompanies.Count = 0 Then
+                    If ReverseLookup = True Then
+                        MessageBox.Show("No " + Preferences.GetValue("ACT.Entity.Company.Text") + "(s) not-attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        MessageBox.Show("No " + Preferences.GetValue("ACT.Entity.Company.Text") + "(s) attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
+                ElseIf lstCompanies.Count = 1 Then
+                    RemoveHostAppplicationHandlers()
+                    HostApplication.UICompanyManager.ShowCompany(lstCompanies.Item(0))
+                    If Not ImpactforACT Is Nothing Then
+                        ImpactforACT.ShowViewACT()
+                        ImpactforACT.ChangeSelectedTableIndex("Act.UI.ICompanyDetailView")
+                    End If
+                    AddHostAppplicationHandlers()
+                Else
+                    RemoveHostAppplicationHandlers()
+                    ' The company query is replaced with a Custom one that has no criteria, so
+                    ' the list view is not tied to an earlier search. The found list is
+                    ' assigned only after the view is shown.
+                    HostApplication.ApplicationState.CurrentCompanyQuery = New UILookupManager.SimpleCompanyQuery(Nothing, Nothing, UILookupManager.SimpleCompanyQuery.CompanyQueryType.Custom)
+                    HostApplication.UICompanyManager.ShowListView()
+                    HostApplication.ApplicationState.CurrentCompanyList = lstCompanies
+                    If Not ImpactforACT Is Nothing Then
+                        ImpactforACT.ShowViewACT()
+                        ImpactforACT.ChangeSelectedTableIndex("Act.UI.ICompanyListView")
+                    End If
+                    AddHostAppplicationHandlers()
+                End If
+
+            End If
+        Catch ex As Exception
+            Call LogError.Write(ex, "LookupCompanies")
+        End Try
+    End Sub
+
+
+#End Region
+
+
+End Class

@@ -1,0 +1,80 @@
+Imports Janus.Windows.GridEX
+
+
+Partial Class UsrViewCalendar
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ImageListPowerNotes As System.Windows.Forms.ImageList
+    Friend WithEvents ImageListAppointments As System.Windows.Forms.ImageList
+    Friend WithEvents imgGridEx As System.Windows.Forms.ImageList
+    Friend WithEvents UiPanelManager1 As Janus.Windows.UI.Dock.UIPanelManager
+    Friend WithEvents UiPanelGroupPreferences As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents uiPanelTypes As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelTypesContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelPriority As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelPriorityContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelUsers As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelUsersContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelResources As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelResourcesContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelOptions As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelOptionsContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelColorRules As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelColorRulesContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelCalendarSmall As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelCalendarSmallContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents UiPanelGroup1 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents TopRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents UiCommandManager1 As Janus.Windows.UI.CommandBars.UICommandManager
+    Friend WithEvents BottomRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents LeftRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents RightRebar1 As Janus.Windows.UI.CommandBars.UIRebar
+    Friend WithEvents imgMenu As System.Windows.Forms.ImageList
+    Friend WithEvents ACT_Schedule1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEdit1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Clear_multiple_activities1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDelete1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColor1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocuments1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQuery1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumns1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents SORT1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator5 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents GROUPBY1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents EXPAND1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents COLLAPSE1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator6 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOptions1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator7 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents REFRESHTASKS1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator8 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents EXPORT2EXCEL1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents PRINT1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator9 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelp1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Schedule2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEdit2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Clear_multiple_activities2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDelete2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator10 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator11 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocuments2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator12 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQuery2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator13 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumns2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents SORT2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator14 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents GROUPBY2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents EXPAND2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents COLLAPSE2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator15 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOptions2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator16 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents REFRESHTASKS2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator17 As Janus.Windows.UI.CommandBars.UICommand
+End Class

@@ -1,0 +1,82 @@
+Partial Class UsrViewCalendar
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents uiBtnWorkWeek As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnWeek As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnDay As Janus.Windows.EditControls.UIButton
+    Friend WithEvents mnuOpenActivity As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOpenStatus As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOpenSeries As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHidePanels As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMapIt As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColorCurrent1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents SeparatorAfterColor As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOpenActivity1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachto1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMapIt1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator28 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuClear1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDelete4 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator36 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOpenParent1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents c As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuOpenStatus1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator29 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Goto_contact1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ACT_Create_lookup1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator31 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents RESETPANELS3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSendEmails As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSendEmails1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents uiPanelGridExTasks As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelGridExTasksContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiPanelPowerNotes As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelPowerNotesContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents UiPanelGroup2 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents UiPanelGroupSideBar As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents UiPanelGroup3 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents mnuManageTeams As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuManageTeams1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator30 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuUsersShowteams As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuUsersShowteams1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectTeams As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectTeam1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectResourceSet As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectResourceSet1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents TimerRefresh As System.Windows.Forms.Timer
+
+    Friend WithEvents uiPanelDayView As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelDayViewContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+
+    Public WithEvents oDSTasks As System.Data.DataSet
+    Friend WithEvents Tasks As System.Data.DataTable
+    Friend WithEvents DataColumn1 As System.Data.DataColumn
+    Friend WithEvents DataColumn2 As System.Data.DataColumn
+    Friend WithEvents DataColumn3 As System.Data.DataColumn
+    Friend WithEvents DataColumn4 As System.Data.DataColumn
+    Friend WithEvents DataColumn5 As System.Data.DataColumn
+    Friend WithEvents DataColumn6 As System.Data.DataColumn
+    Friend WithEvents DataColumn7 As System.Data.DataColumn
+    Friend WithEvents DataColumn8 As System.Data.DataColumn
+    Friend WithEvents DataColumn9 As System.Data.DataColumn
+    Friend WithEvents DataColumn10 As System.Data.DataColumn
+    Friend WithEvents DataColumn11 As System.Data.DataColumn
+    Friend WithEvents DataColumn12 As System.Data.DataColumn
+    Friend WithEvents DataColumn13 As System.Data.DataColumn
+    Friend WithEvents DataColumn14 As System.Data.DataColumn
+    Friend WithEvents DataColumn15 As System.Data.DataColumn
+    Friend WithEvents DataColumn16 As System.Data.DataColumn
+    Friend WithEvents DataColumn17 As System.Data.DataColumn
+    Friend WithEvents DataColumn18 As System.Data.DataColumn
+    Friend WithEvents DataColumn19 As System.Data.DataColumn
+    Friend WithEvents DataColumn20 As System.Data.DataColumn
+    Friend WithEvents DataColumn21 As System.Data.DataColumn
+    Friend WithEvents DataColumn22 As System.Data.DataColumn
+    Friend WithEvents DataColumn23 As System.Data.DataColumn
+    Friend WithEvents DataColumn24 As System.Data.DataColumn
+    Friend WithEvents DataColumn25 As System.Data.DataColumn
+    Friend WithEvents DataColumn26 As System.Data.DataColumn
+    Friend WithEvents DataColumn27 As System.Data.DataColumn
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class UsrViewOpportunityList
+    Inherits UserControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class UsrViewOpportunityList
+    Inherits System.Windows.Forms.UserControl
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class UsrViewOpportunityList
+    Inherits System.Windows.Forms.UserControl
+
+End Class

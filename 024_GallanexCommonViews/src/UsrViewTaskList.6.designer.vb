@@ -1,0 +1,56 @@
+Partial Class UsrViewTaskList
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents HELP2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ABOUT2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents RESETPANELS2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator14 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents uiTaskListToolbarExtended As Janus.Windows.UI.CommandBars.UICommandBar
+    Friend WithEvents REFRESHTASKS2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Reschedule_Calendar As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents APPEARENCE1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator17 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents PRINT2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents EXPORT2EXCEL2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator20 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents SORT2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents GROUPBY2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents EXPAND2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents COLLAPSE2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator22 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_editMode As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_TagMode As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator24 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_ExportTo As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents tbACT_Schedule As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuErase As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewCardStyle As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewToolbar As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuACT_viewFilterPanel As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectAll As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectNone As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectorRefresh As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectAll1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectNone1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator29 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectorRefresh1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ContextMenuDates As Janus.Windows.UI.CommandBars.UIContextMenu
+    Friend WithEvents oDSInvitations As System.Data.DataSet
+    Friend WithEvents DataTable1 As System.Data.DataTable
+    Friend WithEvents DataColumn231 As System.Data.DataColumn
+    Friend WithEvents DataColumn233 As System.Data.DataColumn
+    Friend WithEvents DataColumn234 As System.Data.DataColumn
+    Friend WithEvents MnuChangePriority As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuChangeType As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuChangeRegarding As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFilter2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectMultiple As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSelectMultiple1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator31 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSortDescending As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuSortAscending As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsBestFit As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsBestFitAll As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsAutoFit As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsFrozen As Janus.Windows.UI.CommandBars.UICommand
+End Class

@@ -1,0 +1,72 @@
+Partial Public Class usrViewGeneric
+    Inherits UserControl
+
+#Region " Windows Form Designer generated code "
+    Friend WithEvents mnuColor As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColorApply1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColorRules3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuQueryFilterRow1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMoveUp As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMoveDown As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFind As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents GridEX_YesNo As Janus.Windows.GridEX.GridEX
+    Friend WithEvents mnuDockedReset2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator34 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToParent As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToParent1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator39 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachTo As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToParentEntity1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToParent2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator21 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToContact1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToCompanies1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToGroups1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToParentEntity As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToContact As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToGroups As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToCompanies As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMarkSelected As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMarkLogicalFieldsTRUE1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMarkCompleted As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator40 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToContact2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToCompanies2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuAttachToGroups2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMarkLogicalFields1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator41 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldReplace As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator43 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGoToContact2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGotoGroups1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGoToCompanies1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGoToContact As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGotoGroups As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuGoToCompanies As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedContact As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedCompanies As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedGroups As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupContacts1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupCompanies1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupGroups1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupContacts As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupCompanies As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLookupGroups As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEntityNew3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEntityEdit3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEntityDelete3 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents ChildItems As System.Data.DataTable
+    Friend WithEvents DataColumn4 As System.Data.DataColumn
+    Friend WithEvents mnuOpenParent As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents OpenParent1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldCopy As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldReplace1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldSwap1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldCopy1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuFieldSwap As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents uiPanelSubEntityList As System.Windows.Forms.Panel
+    Friend WithEvents mnuColumnsDuplicate As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsDuplicate1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuMathFunctions As Janus.Windows.UI.CommandBars.UICommand
+#End Region
+End Class

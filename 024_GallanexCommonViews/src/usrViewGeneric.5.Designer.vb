@@ -1,0 +1,63 @@
+Partial Class usrViewGeneric
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents uiPanelChart As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelChartContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents uiBtnChartOpenDesign As System.Windows.Forms.Button
+    Friend WithEvents ImgPanels As System.Windows.Forms.ImageList
+    Friend WithEvents imgMenu As System.Windows.Forms.ImageList
+    Friend WithEvents uiToolbarV4 As Janus.Windows.UI.CommandBars.UICommandBar
+    Friend WithEvents mnuOptions_General As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutGridexDropDown As Janus.Windows.UI.CommandBars.UICommand
+
+    Friend WithEvents mnuOptions_General2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator17 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedContact2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedCompanies2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCreateLooupReversedGroups2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents pbPullDown As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuViewDetails As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuViewList As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents UiPanelGroup2 As Janus.Windows.UI.Dock.UIPanelGroup
+    Friend WithEvents mnuNavFirst As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavBack As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavNext As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavLast As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavPositiontext As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutDetailsDropDown As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutDetailsDesigner As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuViewBoth As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutGridexDesigner As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuExpand2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuCollapse2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents pbPullRight As System.Windows.Forms.PictureBox
+    Friend WithEvents pbPullLeft As System.Windows.Forms.PictureBox
+    Friend WithEvents pbPullUp As System.Windows.Forms.PictureBox
+    Friend WithEvents mnuViewDetails1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuViewList1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuViewBoth1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavFirst1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavBack1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavPositiontext1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavNext1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuNavLast1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator9 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEntityNew5 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuEntityEdit5 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuDocuments2 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuPrint1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator31 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutDetailsDesigner1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutDetailsDropDown1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuLayoutGridexDropDown1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Separator33 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuHelp1 As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents uiPanelCustom1 As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelCustom1Container As Janus.Windows.UI.Dock.UIPanelInnerContainer
+    Friend WithEvents GridEX_Custom1 As Janus.Windows.GridEX.GridEX
+    Friend WithEvents uiPanelCustom2 As Janus.Windows.UI.Dock.UIPanel
+    Friend WithEvents uiPanelCustom2Container As Janus.Windows.UI.Dock.UIPanelInnerContainer
+End Class

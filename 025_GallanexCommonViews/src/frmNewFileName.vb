@@ -1,0 +1,38 @@
+Imports Gallanex.Common.Classes.CustomControls
+Imports Gallanex.Common.Classes
+
+Public Class frmNewFileName
+    Inherits FormGallanex
+
+    Dim PreferencesEntity As Preferences_View
+    Dim FilePath As String = String.Empty
+
+    Public Sub New(ByVal cPreferencesEntity As Preferences_View, ByVal FilePath As String)
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        Me.PreferencesEntity = cPreferencesEntity
+        Me.FilePath = FilePath
+
+    End Sub
+
+    ''' <summary>
+    ''' FilePath is joined to the trimmed name without a separator, so it must end with one; e.g.
+    ''' C:\L\ and Sales give C:\L\Sales.Layout.
+    ''' </summary>
+    Private Sub uiBtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSave.Click
+
+
+        'check if layout file exists and ask before replacing it
+        If System.IO.File.Exists(FilePath & txtLayoutName.Text.Trim & ".Layout") Then
+            ' Answering No leaves the dialog open so the name can be edited.
+            If MessageBox.Show("Layout already exists." & ControlChars.CrLf & "Do you want to replace it?", "Save Layout", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
+                Exit Sub
+            End If
+        End If
+
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+End Class

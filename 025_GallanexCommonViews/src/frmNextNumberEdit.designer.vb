@@ -1,0 +1,394 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmNextNumberEdit
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.txtNumber = New Gallanex.Common.Classes.CustomControls.TextBoxGallanex()
+        Me.uiBtnSave = New Gallanex.Common.Classes.CustomControls.ButtonGallanex()
+        Me.uiBtnCancel = New Gallanex.Common.Classes.CustomControls.ButtonGallanex()
+        Me.RadNumber = New Gallanex.Common.Classes.CustomControls.RadioButtonGallanex()
+        Me.radRandom = New Gallanex.Common.Classes.CustomControls.RadioButtonGallanex()
+        Me.numRandom = New Gallanex.Common.Classes.CustomControls.NumericUpDownGallanex()
+        Me.LabelGallanex1 = New Gallanex.Common.Classes.CustomControls.LabelGallanex()
+        Me.txtNumberStatic = New Gallanex.Common.Classes.CustomControls.TextBoxGallanex()
+        Me.RadStatic = New Gallanex.Common.Classes.CustomControls.RadioButtonGallanex()
+        Me.cboACTfields = New System.Windows.Forms.ComboBox()
+        Me.radACTField = New Gallanex.Common.Classes.CustomControls.RadioButtonGallanex()
+        Me.txtDescription = New Gallanex.Common.Classes.CustomControls.TextBoxGallanex()
+        Me.LabelGallanex2 = New Gallanex.Common.Classes.CustomControls.LabelGallanex()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.pnlOpportunityOptions = New DevExpress.XtraEditors.GroupControl()
+        Me.GroupControl1 = New DevExpress.XtraEditors.GroupControl()
+        CType(Me.numRandom, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel1.SuspendLayout()
+        CType(Me.pnlOpportunityOptions, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlOpportunityOptions.SuspendLayout()
+        CType(Me.GroupControl1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupControl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'txtNumber
+        '
+        Me.txtNumber.ACTBindable = True
+        Me.txtNumber.ACTField = Nothing
+        Me.txtNumber.ACTFieldDescriptor = Nothing
+        Me.txtNumber.ACTFieldType = CType(1, Act.Framework.Database.FieldDataType)
+        Me.txtNumber.ACTisRemovable = "True"
+        Me.txtNumber.ACTSecurity = ""
+        Me.txtNumber.BackColor = System.Drawing.Color.White
+        Me.txtNumber.EntityBindingSource = Nothing
+        Me.txtNumber.EntityBitMap = Nothing
+        Me.txtNumber.EntityDescriptor = Nothing
+        Me.txtNumber.EntityIcon = Nothing
+        Me.txtNumber.EntityList = Nothing
+        Me.txtNumber.EntityManager = Nothing
+        Me.txtNumber.EntityName = ""
+        Me.txtNumber.FieldDescriptor = Nothing
+        Me.txtNumber.HostFramework = Nothing
+        Me.txtNumber.isEnabled = True
+        Me.txtNumber.isVisible = True
+        Me.txtNumber.Location = New System.Drawing.Point(159, 36)
+        Me.txtNumber.Name = "txtNumber"
+        Me.txtNumber.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtNumber.SelectFieldOnEntry = False
+        Me.txtNumber.Size = New System.Drawing.Size(143, 21)
+        Me.txtNumber.TabIndex = 0
+        Me.txtNumber.Tooltip = ""
+        Me.txtNumber.Value = Nothing
+        Me.txtNumber.ValueType = Gallanex.Common.Classes.CustomControls.TextBoxGallanex.ValueTypes.AllValues
+        '
+        'uiBtnSave
+        '
+        Me.uiBtnSave.ACTisRemovable = "True"
+        Me.uiBtnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnSave.BorderColor = System.Drawing.Color.Black
+        Me.uiBtnSave.BorderWidth = 1
+        Me.uiBtnSave.ButtonText = "&Save"
+        Me.uiBtnSave.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnSave.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnSave.Location = New System.Drawing.Point(129, 9)
+        Me.uiBtnSave.Name = "uiBtnSave"
+        Me.uiBtnSave.Size = New System.Drawing.Size(100, 30)
+        Me.uiBtnSave.TabIndex = 0
+        Me.uiBtnSave.Text = "&Save"
+        Me.uiBtnSave.Tooltip = ""
+        Me.uiBtnSave.UseVisualStyleBackColor = True
+        '
+        'uiBtnCancel
+        '
+        Me.uiBtnCancel.ACTisRemovable = "True"
+        Me.uiBtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnCancel.BorderColor = System.Drawing.Color.Black
+        Me.uiBtnCancel.BorderWidth = 1
+        Me.uiBtnCancel.ButtonText = "&Cancel"
+        Me.uiBtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.uiBtnCancel.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.uiBtnCancel.Location = New System.Drawing.Point(248, 9)
+        Me.uiBtnCancel.Name = "uiBtnCancel"
+        Me.uiBtnCancel.Size = New System.Drawing.Size(100, 30)
+        Me.uiBtnCancel.TabIndex = 1
+        Me.uiBtnCancel.Text = "&Cancel"
+        Me.uiBtnCancel.Tooltip = ""
+        Me.uiBtnCancel.UseVisualStyleBackColor = True
+        '
+        'RadNumber
+        '
+        Me.RadNumber.ACTBindable = True
+        Me.RadNumber.ACTField = Nothing
+        Me.RadNumber.ACTisRemovable = "True"
+        Me.RadNumber.ACTSecurity = ""
+        Me.RadNumber.AutoSize = True
+        Me.RadNumber.BackColor = System.Drawing.Color.Transparent
+        Me.RadNumber.Checked = True
+        Me.RadNumber.isEnabled = True
+        Me.RadNumber.isVisible = True
+        Me.RadNumber.Location = New System.Drawing.Point(20, 36)
+        Me.RadNumber.Name = "RadNumber"
+        Me.RadNumber.Size = New System.Drawing.Size(113, 17)
+        Me.RadNumber.TabIndex = 3
+        Me.RadNumber.TabStop = True
+        Me.RadNumber.Text = "Auto-Incremented"
+        Me.RadNumber.Tooltip = ""
+        Me.RadNumber.UseVisualStyleBackColor = False
+        '
+        'radRandom
+        '
+        Me.radRandom.ACTBindable = True
+        Me.radRandom.ACTField = Nothing
+        Me.radRandom.ACTisRemovable = "True"
+        Me.radRandom.ACTSecurity = ""
+        Me.radRandom.AutoSize = True
+        Me.radRandom.BackColor = System.Drawing.Color.Transparent
+        Me.radRandom.isEnabled = True
+        Me.radRandom.isVisible = True
+        Me.radRandom.Location = New System.Drawing.Point(20, 61)
+        Me.radRandom.Name = "radRandom"
+        Me.radRandom.Size = New System.Drawing.Size(64, 17)
+        Me.radRandom.TabIndex = 4
+        Me.radRandom.Text = "Random"
+        Me.radRandom.Tooltip = ""
+        Me.radRandom.UseVisualStyleBackColor = False
+        '
+        'numRandom
+        '
+        Me.numRandom.ACTBindable = True
+        Me.numRandom.ACTField = Nothing
+        Me.numRandom.ACTFieldDescriptor = Nothing
+        Me.numRandom.ACTFieldType = CType(7, Act.Framework.Database.FieldDataType)
+        Me.numRandom.ACTisRemovable = "True"
+        Me.numRandom.ACTSecurity = ""
+        Me.numRandom.BackColor = System.Drawing.Color.White
+        Me.numRandom.EntityBindingSource = Nothing
+        Me.numRandom.EntityBitMap = Nothing
+        Me.numRandom.EntityDescriptor = Nothing
+        Me.numRandom.EntityIcon = Nothing
+        Me.numRandom.EntityList = Nothing
+        Me.numRandom.EntityManager = Nothing
+        Me.numRandom.EntityName = ""
+        Me.numRandom.FieldDescriptor = Nothing
+        Me.numRandom.HostFramework = Nothing
+        Me.numRandom.isEnabled = True
+        Me.numRandom.isVisible = True
+        Me.numRandom.Location = New System.Drawing.Point(160, 61)
+        Me.numRandom.Maximum = New Decimal(New Integer() {0, 1, 0, 0})
+        Me.numRandom.Name = "numRandom"
+        Me.numRandom.Size = New System.Drawing.Size(36, 21)
+        Me.numRandom.TabIndex = 1
+        Me.numRandom.Tooltip = ""
+        Me.numRandom.ValueInteger = 0
+        '
+        'LabelGallanex1
+        '
+        Me.LabelGallanex1.ACTField = Nothing
+        Me.LabelGallanex1.ACTisRemovable = "True"
+        Me.LabelGallanex1.ACTSecurity = ""
+        Me.LabelGallanex1.AutoSize = True
+        Me.LabelGallanex1.BackColor = System.Drawing.Color.Transparent
+        Me.LabelGallanex1.LabelText = "characters long"
+        Me.LabelGallanex1.Location = New System.Drawing.Point(202, 66)
+        Me.LabelGallanex1.Name = "LabelGallanex1"
+        Me.LabelGallanex1.Size = New System.Drawing.Size(81, 13)
+        Me.LabelGallanex1.TabIndex = 6
+        Me.LabelGallanex1.Text = "characters long"
+        Me.LabelGallanex1.Tooltip = ""
+        '
+        'txtNumberStatic
+        '
+        Me.txtNumberStatic.ACTBindable = True
+        Me.txtNumberStatic.ACTField = Nothing
+        Me.txtNumberStatic.ACTFieldDescriptor = Nothing
+        Me.txtNumberStatic.ACTFieldType = CType(1, Act.Framework.Database.FieldDataType)
+        Me.txtNumberStatic.ACTisRemovable = "True"
+        Me.txtNumberStatic.ACTSecurity = ""
+        Me.txtNumberStatic.BackColor = System.Drawing.Color.White
+        Me.txtNumberStatic.EntityBindingSource = Nothing
+        Me.txtNumberStatic.EntityBitMap = Nothing
+        Me.txtNumberStatic.EntityDescriptor = Nothing
+        Me.txtNumberStatic.EntityIcon = Nothing
+        Me.txtNumberStatic.EntityList = Nothing
+        Me.txtNumberStatic.EntityManager = Nothing
+        Me.txtNumberStatic.EntityName = ""
+        Me.txtNumberStatic.FieldDescriptor = Nothing
+        Me.txtNumberStatic.HostFramework = Nothing
+        Me.txtNumberStatic.isEnabled = True
+        Me.txtNumberStatic.isVisible = True
+        Me.txtNumberStatic.Location = New System.Drawing.Point(159, 113)
+        Me.txtNumberStatic.Name = "txtNumberStatic"
+        Me.txtNumberStatic.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtNumberStatic.SelectFieldOnEntry = False
+        Me.txtNumberStatic.Size = New System.Drawing.Size(143, 21)
+        Me.txtNumberStatic.TabIndex = 10
+        Me.txtNumberStatic.Tooltip = ""
+        Me.txtNumberStatic.Value = Nothing
+        Me.txtNumberStatic.ValueType = Gallanex.Common.Classes.CustomControls.TextBoxGallanex.ValueTypes.AllValues
+        '
+        'RadStatic
+        '
+        Me.RadStatic.ACTBindable = True
+        Me.RadStatic.ACTField = Nothing
+        Me.RadStatic.ACTisRemovable = "True"
+        Me.RadStatic.ACTSecurity = ""
+        Me.RadStatic.AutoSize = True
+        Me.RadStatic.BackColor = System.Drawing.Color.Transparent
+        Me.RadStatic.isEnabled = True
+        Me.RadStatic.isVisible = True
+        Me.RadStatic.Location = New System.Drawing.Point(20, 110)
+        Me.RadStatic.Name = "RadStatic"
+        Me.RadStatic.Size = New System.Drawing.Size(113, 17)
+        Me.RadStatic.TabIndex = 9
+        Me.RadStatic.Text = "Static - No change"
+        Me.RadStatic.Tooltip = ""
+        Me.RadStatic.UseVisualStyleBackColor = False
+        '
+        'cboACTfields
+        '
+        Me.cboACTfields.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboACTfields.Location = New System.Drawing.Point(159, 87)
+        Me.cboACTfields.Name = "cboACTfields"
+        Me.cboACTfields.Size = New System.Drawing.Size(143, 21)
+        Me.cboACTfields.TabIndex = 8
+        '
+        'radACTField
+        '
+        Me.radACTField.ACTBindable = True
+        Me.radACTField.ACTField = Nothing
+        Me.radACTField.ACTisRemovable = "True"
+        Me.radACTField.ACTSecurity = ""
+        Me.radACTField.AutoSize = True
+        Me.radACTField.BackColor = System.Drawing.Color.Transparent
+        Me.radACTField.isEnabled = True
+        Me.radACTField.isVisible = True
+        Me.radACTField.Location = New System.Drawing.Point(20, 85)
+        Me.radACTField.Name = "radACTField"
+        Me.radACTField.Size = New System.Drawing.Size(70, 17)
+        Me.radACTField.TabIndex = 7
+        Me.radACTField.Text = "ACT Field"
+        Me.radACTField.Tooltip = ""
+        Me.radACTField.UseVisualStyleBackColor = False
+        '
+        'txtDescription
+        '
+        Me.txtDescription.ACTBindable = True
+        Me.txtDescription.ACTField = Nothing
+        Me.txtDescription.ACTFieldDescriptor = Nothing
+        Me.txtDescription.ACTFieldType = CType(1, Act.Framework.Database.FieldDataType)
+        Me.txtDescription.ACTisRemovable = "True"
+        Me.txtDescription.ACTSecurity = ""
+        Me.txtDescription.BackColor = System.Drawing.Color.White
+        Me.txtDescription.EntityBindingSource = Nothing
+        Me.txtDescription.EntityBitMap = Nothing
+        Me.txtDescription.EntityDescriptor = Nothing
+        Me.txtDescription.EntityIcon = Nothing
+        Me.txtDescription.EntityList = Nothing
+        Me.txtDescription.EntityManager = Nothing
+        Me.txtDescription.EntityName = ""
+        Me.txtDescription.FieldDescriptor = Nothing
+        Me.txtDescription.HostFramework = Nothing
+        Me.txtDescription.isEnabled = True
+        Me.txtDescription.isVisible = True
+        Me.txtDescription.Location = New System.Drawing.Point(16, 53)
+        Me.txtDescription.Name = "txtDescription"
+        Me.txtDescription.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtDescription.SelectFieldOnEntry = False
+        Me.txtDescription.Size = New System.Drawing.Size(286, 21)
+        Me.txtDescription.TabIndex = 0
+        Me.txtDescription.Tooltip = ""
+        Me.txtDescription.Value = Nothing
+        Me.txtDescription.ValueType = Gallanex.Common.Classes.CustomControls.TextBoxGallanex.ValueTypes.AllValues
+        '
+        'LabelGallanex2
+        '
+        Me.LabelGallanex2.ACTField = Nothing
+        Me.LabelGallanex2.ACTisRemovable = "True"
+        Me.LabelGallanex2.ACTSecurity = ""
+        Me.LabelGallanex2.AutoSize = True
+        Me.LabelGallanex2.BackColor = System.Drawing.Color.Transparent
+        Me.LabelGallanex2.LabelText = "Enter a description for this next number series"
+        Me.LabelGallanex2.Location = New System.Drawing.Point(17, 35)
+        Me.LabelGallanex2.Name = "LabelGallanex2"
+        Me.LabelGallanex2.Size = New System.Drawing.Size(229, 13)
+        Me.LabelGallanex2.TabIndex = 11
+        Me.LabelGallanex2.Text = "Enter a description for this next number series"
+        Me.LabelGallanex2.Tooltip = ""
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.uiBtnCancel)
+        Me.Panel1.Controls.Add(Me.uiBtnSave)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel1.Location = New System.Drawing.Point(0, 280)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(372, 50)
+        Me.Panel1.TabIndex = 190
+        '
+        'pnlOpportunityOptions
+        '
+        Me.pnlOpportunityOptions.Controls.Add(Me.txtDescription)
+        Me.pnlOpportunityOptions.Controls.Add(Me.LabelGallanex2)
+        Me.pnlOpportunityOptions.Location = New System.Drawing.Point(9, 12)
+        Me.pnlOpportunityOptions.Name = "pnlOpportunityOptions"
+        Me.pnlOpportunityOptions.Size = New System.Drawing.Size(346, 102)
+        Me.pnlOpportunityOptions.TabIndex = 191
+        Me.pnlOpportunityOptions.Text = "Series Description"
+        '
+        'GroupControl1
+        '
+        Me.GroupControl1.Controls.Add(Me.txtNumberStatic)
+        Me.GroupControl1.Controls.Add(Me.RadNumber)
+        Me.GroupControl1.Controls.Add(Me.LabelGallanex1)
+        Me.GroupControl1.Controls.Add(Me.RadStatic)
+        Me.GroupControl1.Controls.Add(Me.radACTField)
+        Me.GroupControl1.Controls.Add(Me.radRandom)
+        Me.GroupControl1.Controls.Add(Me.cboACTfields)
+        Me.GroupControl1.Controls.Add(Me.numRandom)
+        Me.GroupControl1.Controls.Add(Me.txtNumber)
+        Me.GroupControl1.Location = New System.Drawing.Point(9, 132)
+        Me.GroupControl1.Name = "GroupControl1"
+        Me.GroupControl1.Size = New System.Drawing.Size(346, 144)
+        Me.GroupControl1.TabIndex = 192
+        Me.GroupControl1.Text = "Series Type"
+        '
+        'frmNextNumberEdit
+        '
+        Me.AcceptButton = Me.uiBtnSave
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.uiBtnCancel
+        Me.ClientSize = New System.Drawing.Size(372, 330)
+        Me.Controls.Add(Me.GroupControl1)
+        Me.Controls.Add(Me.pnlOpportunityOptions)
+        Me.Controls.Add(Me.Panel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmNextNumberEdit"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Edit Series"
+        CType(Me.numRandom, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel1.ResumeLayout(False)
+        CType(Me.pnlOpportunityOptions, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlOpportunityOptions.ResumeLayout(False)
+        Me.pnlOpportunityOptions.PerformLayout()
+        CType(Me.GroupControl1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupControl1.ResumeLayout(False)
+        Me.GroupControl1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents txtNumber As Gallanex.Common.Classes.CustomControls.TextBoxGallanex
+    Friend WithEvents uiBtnSave As Gallanex.Common.Classes.CustomControls.ButtonGallanex
+    Friend WithEvents uiBtnCancel As Gallanex.Common.Classes.CustomControls.ButtonGallanex
+    Friend WithEvents RadNumber As Gallanex.Common.Classes.CustomControls.RadioButtonGallanex
+    Friend WithEvents radRandom As Gallanex.Common.Classes.CustomControls.RadioButtonGallanex
+    Friend WithEvents numRandom As Gallanex.Common.Classes.CustomControls.NumericUpDownGallanex
+    Friend WithEvents LabelGallanex1 As Gallanex.Common.Classes.CustomControls.LabelGallanex
+    Friend WithEvents txtDescription As Gallanex.Common.Classes.CustomControls.TextBoxGallanex
+    Friend WithEvents radACTField As Gallanex.Common.Classes.CustomControls.RadioButtonGallanex
+    Friend WithEvents cboACTfields As System.Windows.Forms.ComboBox
+    Friend WithEvents txtNumberStatic As Gallanex.Common.Classes.CustomControls.TextBoxGallanex
+    Friend WithEvents RadStatic As Gallanex.Common.Classes.CustomControls.RadioButtonGallanex
+    Friend WithEvents LabelGallanex2 As Gallanex.Common.Classes.CustomControls.LabelGallanex
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlOpportunityOptions As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents GroupControl1 As DevExpress.XtraEditors.GroupControl
+End Class

@@ -1,0 +1,8 @@
+using System.Windows.Forms;
+
+namespace Gallanex.UI.Designer
+{
+    class MyPropertyGrid : Control
+    {
+    }
+}

@@ -1,0 +1,458 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmPhoneDial
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmPhoneDial))
+        Me.cboDurationValue = New System.Windows.Forms.ComboBox
+        Me.UiBtnPlay = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnStop = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnSettings = New Janus.Windows.EditControls.UIButton
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.txtAttachments = New System.Windows.Forms.TextBox
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.CalcboTime = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.UiBtnReset = New Janus.Windows.EditControls.UIButton
+        Me.UiChkPrivate = New Janus.Windows.EditControls.UICheckBox
+        Me.UiBtnFollowUp = New Janus.Windows.EditControls.UIButton
+        Me.UibtnOK = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnCancel = New Janus.Windows.EditControls.UIButton
+        Me.UiBtnAssociatedWith = New Janus.Windows.EditControls.UIButton
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.UibtnAttach = New Janus.Windows.EditControls.UIButton
+        Me.UiBbtnContacts = New Janus.Windows.EditControls.UIButton
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.cboRegarding = New System.Windows.Forms.ComboBox
+        Me.cboUsers = New System.Windows.Forms.ComboBox
+        Me.CalcboDate = New Janus.Windows.CalendarCombo.CalendarCombo
+        Me.cboResults = New System.Windows.Forms.ComboBox
+        Me.cboTypes = New System.Windows.Forms.ComboBox
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.cboDuration = New System.Windows.Forms.ComboBox
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.txtAttachedTo = New Gallanex.Common.Classes.CustomControls.AttachedTo
+        Me.SuspendLayout()
+        '
+        'cboDurationValue
+        '
+        Me.cboDurationValue.BackColor = System.Drawing.SystemColors.Menu
+        Me.cboDurationValue.Items.AddRange(New Object() {"15 Min", "30 Min", "45 Min", "1 Hr", "1 Hr 30 Min", "2 Hr", "2 Hr 30 Min", "3 Hr", "3 Hr 30 Min", "4 Hr", "4 Hr 30 Min"})
+        Me.cboDurationValue.Location = New System.Drawing.Point(339, 66)
+        Me.cboDurationValue.Name = "cboDurationValue"
+        Me.cboDurationValue.Size = New System.Drawing.Size(86, 21)
+        Me.cboDurationValue.TabIndex = 86
+        '
+        'UiBtnPlay
+        '
+        Me.UiBtnPlay.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnPlay.Image = CType(resources.GetObject("UiBtnPlay.Image"), System.Drawing.Image)
+        Me.UiBtnPlay.Location = New System.Drawing.Point(639, 66)
+        Me.UiBtnPlay.Name = "UiBtnPlay"
+        Me.UiBtnPlay.Size = New System.Drawing.Size(20, 21)
+        Me.UiBtnPlay.TabIndex = 85
+        '
+        'UiBtnStop
+        '
+        Me.UiBtnStop.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnStop.Image = CType(resources.GetObject("UiBtnStop.Image"), System.Drawing.Image)
+        Me.UiBtnStop.Location = New System.Drawing.Point(639, 66)
+        Me.UiBtnStop.Name = "UiBtnStop"
+        Me.UiBtnStop.Size = New System.Drawing.Size(20, 21)
+        Me.UiBtnStop.TabIndex = 84
+        '
+        'UiBtnSettings
+        '
+        Me.UiBtnSettings.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnSettings.Image = CType(resources.GetObject("UiBtnSettings.Image"), System.Drawing.Image)
+        Me.UiBtnSettings.Location = New System.Drawing.Point(683, 66)
+        Me.UiBtnSettings.Name = "UiBtnSettings"
+        Me.UiBtnSettings.Size = New System.Drawing.Size(20, 21)
+        Me.UiBtnSettings.TabIndex = 83
+        '
+        'Panel1
+        '
+        Me.Panel1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Panel1.Location = New System.Drawing.Point(7, 194)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(786, 257)
+        Me.Panel1.TabIndex = 81
+        '
+        'txtAttachments
+        '
+        Me.txtAttachments.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtAttachments.Location = New System.Drawing.Point(95, 94)
+        Me.txtAttachments.Name = "txtAttachments"
+        Me.txtAttachments.ReadOnly = True
+        Me.txtAttachments.Size = New System.Drawing.Size(608, 20)
+        Me.txtAttachments.TabIndex = 80
+        '
+        'TextBox1
+        '
+        Me.TextBox1.Enabled = False
+        Me.TextBox1.Location = New System.Drawing.Point(95, 122)
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.ReadOnly = True
+        Me.TextBox1.Size = New System.Drawing.Size(100, 20)
+        Me.TextBox1.TabIndex = 58
+        Me.TextBox1.Text = "TextBox1"
+        '
+        'CalcboTime
+        '
+        Me.CalcboTime.CustomFormat = "h:mm tt"
+        Me.CalcboTime.DateFormat = Janus.Windows.CalendarCombo.DateFormat.ShortTime
+        Me.CalcboTime.DropDownCalendar.Name = ""
+        Me.CalcboTime.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        Me.CalcboTime.EditStyle = Janus.Windows.CalendarCombo.EditStyle.UpDown
+        Me.CalcboTime.Location = New System.Drawing.Point(215, 66)
+        Me.CalcboTime.MinuteIncrement = 15
+        Me.CalcboTime.Name = "CalcboTime"
+        Me.CalcboTime.ShowDropDown = False
+        Me.CalcboTime.ShowUpDown = True
+        Me.CalcboTime.Size = New System.Drawing.Size(72, 20)
+        Me.CalcboTime.TabIndex = 79
+        Me.CalcboTime.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2003
+        '
+        'UiBtnReset
+        '
+        Me.UiBtnReset.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnReset.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.UiBtnReset.Image = CType(resources.GetObject("UiBtnReset.Image"), System.Drawing.Image)
+        Me.UiBtnReset.Location = New System.Drawing.Point(661, 66)
+        Me.UiBtnReset.Name = "UiBtnReset"
+        Me.UiBtnReset.Size = New System.Drawing.Size(20, 21)
+        Me.UiBtnReset.TabIndex = 62
+        '
+        'UiChkPrivate
+        '
+        Me.UiChkPrivate.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.UiChkPrivate.Location = New System.Drawing.Point(7, 469)
+        Me.UiChkPrivate.Name = "UiChkPrivate"
+        Me.UiChkPrivate.Size = New System.Drawing.Size(64, 23)
+        Me.UiChkPrivate.TabIndex = 65
+        Me.UiChkPrivate.Text = "Private"
+        '
+        'UiBtnFollowUp
+        '
+        Me.UiBtnFollowUp.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnFollowUp.Enabled = False
+        Me.UiBtnFollowUp.Location = New System.Drawing.Point(71, 467)
+        Me.UiBtnFollowUp.Name = "UiBtnFollowUp"
+        Me.UiBtnFollowUp.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnFollowUp.TabIndex = 67
+        Me.UiBtnFollowUp.Text = "&Follow Up"
+        '
+        'UibtnOK
+        '
+        Me.UibtnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UibtnOK.Location = New System.Drawing.Point(587, 467)
+        Me.UibtnOK.Name = "UibtnOK"
+        Me.UibtnOK.Size = New System.Drawing.Size(100, 30)
+        Me.UibtnOK.TabIndex = 70
+        Me.UibtnOK.Text = "&OK"
+        '
+        'UiBtnCancel
+        '
+        Me.UiBtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBtnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.UiBtnCancel.Location = New System.Drawing.Point(693, 467)
+        Me.UiBtnCancel.Name = "UiBtnCancel"
+        Me.UiBtnCancel.Size = New System.Drawing.Size(100, 30)
+        Me.UiBtnCancel.TabIndex = 71
+        Me.UiBtnCancel.Text = "Cancel"
+        '
+        'UiBtnAssociatedWith
+        '
+        Me.UiBtnAssociatedWith.Enabled = False
+        Me.UiBtnAssociatedWith.Location = New System.Drawing.Point(199, 122)
+        Me.UiBtnAssociatedWith.Name = "UiBtnAssociatedWith"
+        Me.UiBtnAssociatedWith.Size = New System.Drawing.Size(21, 23)
+        Me.UiBtnAssociatedWith.TabIndex = 59
+        Me.UiBtnAssociatedWith.Text = "..."
+        '
+        'UibtnAttach
+        '
+        Me.UibtnAttach.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UibtnAttach.Location = New System.Drawing.Point(711, 94)
+        Me.UibtnAttach.Name = "UibtnAttach"
+        Me.UibtnAttach.Size = New System.Drawing.Size(80, 24)
+        Me.UibtnAttach.TabIndex = 63
+        Me.UibtnAttach.Text = "Attach"
+        '
+        'UiBbtnContacts
+        '
+        Me.UiBbtnContacts.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.UiBbtnContacts.Location = New System.Drawing.Point(711, 38)
+        Me.UiBbtnContacts.Name = "UiBbtnContacts"
+        Me.UiBbtnContacts.Size = New System.Drawing.Size(80, 24)
+        Me.UiBbtnContacts.TabIndex = 61
+        Me.UiBbtnContacts.Text = "Contacts"
+        '
+        'Label11
+        '
+        Me.Label11.Location = New System.Drawing.Point(183, 70)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(29, 16)
+        Me.Label11.TabIndex = 77
+        Me.Label11.Text = "Time:"
+        '
+        'Label10
+        '
+        Me.Label10.Location = New System.Drawing.Point(7, 178)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(56, 23)
+        Me.Label10.TabIndex = 76
+        Me.Label10.Text = "Details"
+        '
+        'cboRegarding
+        '
+        Me.cboRegarding.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboRegarding.Location = New System.Drawing.Point(95, 150)
+        Me.cboRegarding.Name = "cboRegarding"
+        Me.cboRegarding.Size = New System.Drawing.Size(608, 21)
+        Me.cboRegarding.TabIndex = 53
+        '
+        'cboUsers
+        '
+        Me.cboUsers.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboUsers.Enabled = False
+        Me.cboUsers.Location = New System.Drawing.Point(351, 122)
+        Me.cboUsers.Name = "cboUsers"
+        Me.cboUsers.Size = New System.Drawing.Size(352, 21)
+        Me.cboUsers.TabIndex = 60
+        '
+        'CalcboDate
+        '
+        Me.CalcboDate.DropDownCalendar.Name = ""
+        Me.CalcboDate.DropDownCalendar.VisualStyle = Janus.Windows.CalendarCombo.VisualStyle.Office2000
+        Me.CalcboDate.EditStyle = Janus.Windows.CalendarCombo.EditStyle.UpDown
+        Me.CalcboDate.Location = New System.Drawing.Point(95, 66)
+        Me.CalcboDate.Name = "CalcboDate"
+        Me.CalcboDate.Size = New System.Drawing.Size(88, 20)
+        Me.CalcboDate.TabIndex = 56
+        '
+        'cboResults
+        '
+        Me.cboResults.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboResults.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboResults.Location = New System.Drawing.Point(343, 10)
+        Me.cboResults.Name = "cboResults"
+        Me.cboResults.Size = New System.Drawing.Size(360, 21)
+        Me.cboResults.TabIndex = 55
+        '
+        'cboTypes
+        '
+        Me.cboTypes.Location = New System.Drawing.Point(95, 10)
+        Me.cboTypes.Name = "cboTypes"
+        Me.cboTypes.Size = New System.Drawing.Size(200, 21)
+        Me.cboTypes.TabIndex = 54
+        '
+        'Label9
+        '
+        Me.Label9.Location = New System.Drawing.Point(303, 14)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(40, 12)
+        Me.Label9.TabIndex = 75
+        Me.Label9.Text = "Result:"
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(7, 154)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(64, 23)
+        Me.Label8.TabIndex = 74
+        Me.Label8.Text = "Regarding:"
+        '
+        'Label7
+        '
+        Me.Label7.Enabled = False
+        Me.Label7.Location = New System.Drawing.Point(7, 126)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(88, 23)
+        Me.Label7.TabIndex = 73
+        Me.Label7.Text = "Associate With:"
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(7, 98)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(72, 23)
+        Me.Label6.TabIndex = 72
+        Me.Label6.Text = "Attachment:"
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(7, 70)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(48, 23)
+        Me.Label5.TabIndex = 69
+        Me.Label5.Text = "Date:"
+        '
+        'Label3
+        '
+        Me.Label3.Enabled = False
+        Me.Label3.Location = New System.Drawing.Point(255, 126)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(100, 12)
+        Me.Label3.TabIndex = 66
+        Me.Label3.Text = "Record Manager"
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(7, 14)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(32, 23)
+        Me.Label1.TabIndex = 64
+        Me.Label1.Text = "Type:"
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(7, 42)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(48, 23)
+        Me.Label4.TabIndex = 68
+        Me.Label4.Text = "Contact:"
+        '
+        'cboDuration
+        '
+        Me.cboDuration.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cboDuration.BackColor = System.Drawing.SystemColors.Menu
+        Me.cboDuration.Location = New System.Drawing.Point(429, 66)
+        Me.cboDuration.Name = "cboDuration"
+        Me.cboDuration.Size = New System.Drawing.Size(206, 21)
+        Me.cboDuration.TabIndex = 57
+        '
+        'Label12
+        '
+        Me.Label12.Location = New System.Drawing.Point(291, 70)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(56, 16)
+        Me.Label12.TabIndex = 78
+        Me.Label12.Text = "Duration:"
+        '
+        'txtAttachedTo
+        '
+        Me.txtAttachedTo.ACTTable = "Contact"
+        Me.txtAttachedTo.Location = New System.Drawing.Point(95, 39)
+        Me.txtAttachedTo.Name = "txtAttachedTo"
+        Me.txtAttachedTo.ReadOnly = True
+        Me.txtAttachedTo.Size = New System.Drawing.Size(584, 20)
+        Me.txtAttachedTo.TabIndex = 87
+        '
+        'frmPhoneDial
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(800, 501)
+        Me.Controls.Add(Me.txtAttachedTo)
+        Me.Controls.Add(Me.cboDurationValue)
+        Me.Controls.Add(Me.UiBtnPlay)
+        Me.Controls.Add(Me.UiBtnStop)
+        Me.Controls.Add(Me.UiBtnSettings)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.txtAttachments)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.CalcboTime)
+        Me.Controls.Add(Me.UiBtnReset)
+        Me.Controls.Add(Me.UiChkPrivate)
+        Me.Controls.Add(Me.UiBtnFollowUp)
+        Me.Controls.Add(Me.UibtnOK)
+        Me.Controls.Add(Me.UiBtnCancel)
+        Me.Controls.Add(Me.UiBtnAssociatedWith)
+        Me.Controls.Add(Me.UibtnAttach)
+        Me.Controls.Add(Me.UiBbtnContacts)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.cboRegarding)
+        Me.Controls.Add(Me.cboUsers)
+        Me.Controls.Add(Me.CalcboDate)
+        Me.Controls.Add(Me.cboResults)
+        Me.Controls.Add(Me.cboTypes)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.cboDuration)
+        Me.Controls.Add(Me.Label12)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmPhoneDial"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Phone Dialer"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents cboDurationValue As System.Windows.Forms.ComboBox
+    Friend WithEvents UiBtnPlay As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnStop As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnSettings As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents txtAttachments As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents CalcboTime As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents UiBtnReset As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiChkPrivate As Janus.Windows.EditControls.UICheckBox
+    Friend WithEvents UiBtnFollowUp As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UibtnOK As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnCancel As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBtnAssociatedWith As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents UibtnAttach As Janus.Windows.EditControls.UIButton
+    Friend WithEvents UiBbtnContacts As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents cboRegarding As System.Windows.Forms.ComboBox
+    Friend WithEvents cboUsers As System.Windows.Forms.ComboBox
+    Friend WithEvents CalcboDate As Janus.Windows.CalendarCombo.CalendarCombo
+    Friend WithEvents cboResults As System.Windows.Forms.ComboBox
+    Friend WithEvents cboTypes As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboDuration As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtAttachedTo As Gallanex.Common.Classes.CustomControls.AttachedTo
+End Class

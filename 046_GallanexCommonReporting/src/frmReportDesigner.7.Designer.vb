@@ -1,0 +1,53 @@
+Partial Class frmReportDesigner
+    Inherits DevExpress.XtraBars.Ribbon.RibbonForm
+
+    Friend WithEvents PrintPreviewRibbonPageGroup5 As DevExpress.XtraPrinting.Preview.PrintPreviewRibbonPageGroup
+    Friend WithEvents PrintPreviewRibbonPageGroup6 As DevExpress.XtraPrinting.Preview.PrintPreviewRibbonPageGroup
+    Friend WithEvents PrintPreviewRibbonPageGroup7 As DevExpress.XtraPrinting.Preview.PrintPreviewRibbonPageGroup
+    Friend WithEvents XrHtmlRibbonPage1 As DevExpress.XtraReports.UserDesigner.XRHtmlRibbonPage
+    Friend WithEvents XrDesignRibbonPageGroup9 As DevExpress.XtraReports.UserDesigner.XRDesignRibbonPageGroup
+    Friend WithEvents RibbonStatusBar1 As DevExpress.XtraBars.Ribbon.RibbonStatusBar
+    Friend WithEvents XrDesignMdiController1 As DevExpress.XtraReports.UserDesigner.XRDesignMdiController
+    Friend WithEvents XrTabbedMdiManager1 As DevExpress.XtraReports.UserDesigner.XRTabbedMdiManager
+    Friend WithEvents RibbonPageQuery As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents mnu_SaveReport As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_Designer As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_Scripts As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents mnu_RunReport As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_CloseReport As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup3 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup4 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents BarButtonItemSpacer As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItemSpacer2 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_CloseHTMLView As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPageGroup5 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup6 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup7 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup8 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup9 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup10 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents RibbonPageGroup11 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents mnu_saveQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents Mnu_RunQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_PropertiesQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_MapQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_AddTableQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_StatsQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_DataDictionaryQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_SettingsQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_CloseQuery As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents mnu_QueryUndo As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarButtonItemspacer3 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents XrDesignDockManager1 As DevExpress.XtraReports.UserDesigner.XRDesignDockManager
+    Friend WithEvents pnlContainerFillQuery As System.Windows.Forms.SplitContainer
+    Private WithEvents QueryBuilder1 As ActiveDatabaseSoftware.ActiveQueryBuilder.QueryBuilder
+    Friend WithEvents SplitContainerBottom As System.Windows.Forms.SplitContainer
+    Friend WithEvents SyntaxEditorControl1 As Global.Gallanex.Common.Utilities.SyntaxRichTextBox
+    Friend WithEvents uiBtnExportXMLQuery As System.Windows.Forms.Button
+    Friend WithEvents uiBtnExportExcelQuery As System.Windows.Forms.Button
+    Friend WithEvents GridEXResultsQuery As Janus.Windows.GridEX.GridEX
+    Friend WithEvents panelContainer3 As DevExpress.XtraBars.Docking.DockPanel
+    Friend WithEvents GroupAndSortDockPanel1 As DevExpress.XtraReports.UserDesigner.GroupAndSortDockPanel
+    Friend WithEvents GroupAndSortDockPanel1_Container As DevExpress.XtraReports.UserDesigner.DesignControlContainer
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents panelBottom As System.Windows.Forms.Panel
+    Friend WithEvents uiBtnNext As System.Windows.Forms.Button
+    Friend WithEvents uiBtnFinish As System.Windows.Forms.Button
+    Friend WithEvents uiBtnBack As System.Windows.Forms.Button
+    Friend WithEvents uiBtnCancel As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents PanelWizard As System.Windows.Forms.Panel
+    Friend WithEvents imgReport As System.Windows.Forms.ImageList
+    Friend WithEvents wizChild1 As System.Windows.Forms.Panel
+    Friend WithEvents uibtnAddGroup_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemoveGroup_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnAddSort_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemoveSort_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnMoveDown_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnAdd_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnMoveUp_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemove_child1 As Janus.Windows.EditControls.UIButton
+    Friend WithEvents wizMaster As System.Windows.Forms.Panel
+    Friend WithEvents uibtnAddGroup_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemoveGroup_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnAddSort_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemoveSort_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnMoveDown_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uibtnAdd_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnMoveUp_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents uibtnRemove_Parent As Janus.Windows.EditControls.UIButton
+    Friend WithEvents wizReportData As System.Windows.Forms.Panel
+    Friend WithEvents pnlChildren As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents uiBtnMoveDown As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnAdd As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnMoveUp As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnRemove As Janus.Windows.EditControls.UIButton
+    Friend WithEvents picPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents wizWelcome As System.Windows.Forms.Panel
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents panelLeftSidePreview As System.Windows.Forms.Panel
+    Friend WithEvents lblPreview As System.Windows.Forms.Label
+    Friend WithEvents wizChild3 As System.Windows.Forms.Panel
+    Friend WithEvents uibtnAddGroup_child3 As Janus.Windows.EditControls.UIButton
+End Class

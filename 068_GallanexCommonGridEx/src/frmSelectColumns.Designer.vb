@@ -1,0 +1,221 @@
+Partial Public Class frmSelectColumns
+    Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
+
+    Private components As System.ComponentModel.IContainer
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Friend WithEvents uiBtnEdit As Janus.Windows.EditControls.UIButton
+    Friend WithEvents lbVisible As System.Windows.Forms.ListBox
+    Friend WithEvents lbAvail As System.Windows.Forms.ListBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents uiBtnAdd As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnRemove As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnMoveUp As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnMoveDown As Janus.Windows.EditControls.UIButton
+    Friend WithEvents uiBtnOK As Janus.Windows.EditControls.UIButton
+    Friend WithEvents chkAutoSize As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents spnFrozen As System.Windows.Forms.NumericUpDown
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSelectColumns))
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.uiBtnAdd = New Janus.Windows.EditControls.UIButton()
+        Me.uiBtnRemove = New Janus.Windows.EditControls.UIButton()
+        Me.uiBtnMoveUp = New Janus.Windows.EditControls.UIButton()
+        Me.uiBtnMoveDown = New Janus.Windows.EditControls.UIButton()
+        Me.uiBtnOK = New Janus.Windows.EditControls.UIButton()
+        Me.chkAutoSize = New DevExpress.XtraEditors.CheckEdit()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.spnFrozen = New System.Windows.Forms.NumericUpDown()
+        Me.uiBtnEdit = New Janus.Windows.EditControls.UIButton()
+        Me.lbVisible = New System.Windows.Forms.ListBox()
+        Me.lbAvail = New System.Windows.Forms.ListBox()
+        CType(Me.chkAutoSize.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spnFrozen, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Location = New System.Drawing.Point(0, 465)
+        Me.pnlBottonMaster.Size = New System.Drawing.Size(596, 10)
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(8, 8)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(97, 13)
+        Me.Label1.TabIndex = 1
+        Me.Label1.Text = "Available Columns:"
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(342, 8)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(168, 13)
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "Show these columns in this order:"
+        '
+        'uiBtnAdd
+        '
+        Me.uiBtnAdd.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnAdd.Location = New System.Drawing.Point(254, 28)
+        Me.uiBtnAdd.Name = "uiBtnAdd"
+        Me.uiBtnAdd.Size = New System.Drawing.Size(70, 26)
+        Me.uiBtnAdd.TabIndex = 25
+        Me.uiBtnAdd.Text = "Add -->"
+        '
+        'uiBtnRemove
+        '
+        Me.uiBtnRemove.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnRemove.Location = New System.Drawing.Point(254, 60)
+        Me.uiBtnRemove.Name = "uiBtnRemove"
+        Me.uiBtnRemove.Size = New System.Drawing.Size(70, 26)
+        Me.uiBtnRemove.TabIndex = 26
+        Me.uiBtnRemove.Text = "<- Remove"
+        '
+        'uiBtnMoveUp
+        '
+        Me.uiBtnMoveUp.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnMoveUp.Location = New System.Drawing.Point(254, 116)
+        Me.uiBtnMoveUp.Name = "uiBtnMoveUp"
+        Me.uiBtnMoveUp.Size = New System.Drawing.Size(70, 26)
+        Me.uiBtnMoveUp.TabIndex = 27
+        Me.uiBtnMoveUp.Text = "Move Up"
+        '
+        'uiBtnMoveDown
+        '
+        Me.uiBtnMoveDown.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnMoveDown.Location = New System.Drawing.Point(254, 148)
+        Me.uiBtnMoveDown.Name = "uiBtnMoveDown"
+        Me.uiBtnMoveDown.Size = New System.Drawing.Size(70, 26)
+        Me.uiBtnMoveDown.TabIndex = 28
+        Me.uiBtnMoveDown.Text = "Move Down"
+        '
+        'uiBtnOK
+        '
+        Me.uiBtnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnOK.Location = New System.Drawing.Point(481, 432)
+        Me.uiBtnOK.Name = "uiBtnOK"
+        Me.uiBtnOK.Size = New System.Drawing.Size(100, 30)
+        Me.uiBtnOK.TabIndex = 30
+        Me.uiBtnOK.Text = "&OK"
+        '
+        'chkAutoSize
+        '
+        Me.chkAutoSize.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.chkAutoSize.Location = New System.Drawing.Point(8, 400)
+        Me.chkAutoSize.Name = "chkAutoSize"
+        Me.chkAutoSize.Properties.Caption = "Automatically resize columns to fit"
+        Me.chkAutoSize.Size = New System.Drawing.Size(184, 19)
+        Me.chkAutoSize.TabIndex = 31
+        '
+        'Label3
+        '
+        Me.Label3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(48, 432)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(83, 13)
+        Me.Label3.TabIndex = 43
+        Me.Label3.Text = "Frozen Columns"
+        '
+        'spnFrozen
+        '
+        Me.spnFrozen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.spnFrozen.Location = New System.Drawing.Point(8, 432)
+        Me.spnFrozen.Name = "spnFrozen"
+        Me.spnFrozen.Size = New System.Drawing.Size(32, 21)
+        Me.spnFrozen.TabIndex = 42
+        '
+        'uiBtnEdit
+        '
+        Me.uiBtnEdit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.uiBtnEdit.Location = New System.Drawing.Point(382, 392)
+        Me.uiBtnEdit.Name = "uiBtnEdit"
+        Me.uiBtnEdit.Size = New System.Drawing.Size(199, 23)
+        Me.uiBtnEdit.TabIndex = 41
+        Me.uiBtnEdit.Text = "SEE lbVisible.SelectedIndexChanged"
+        '
+        'lbVisible
+        '
+        Me.lbVisible.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lbVisible.Location = New System.Drawing.Point(342, 24)
+        Me.lbVisible.Name = "lbVisible"
+        Me.lbVisible.Size = New System.Drawing.Size(239, 368)
+        Me.lbVisible.TabIndex = 3
+        '
+        'lbAvail
+        '
+        Me.lbAvail.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                Or System.Windows.Forms.AnchorStyles.Left) _
+                Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lbAvail.Location = New System.Drawing.Point(8, 24)
+        Me.lbAvail.Name = "lbAvail"
+        Me.lbAvail.Size = New System.Drawing.Size(232, 368)
+        Me.lbAvail.TabIndex = 0
+        '
+        'frmSelectColumns
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 14)
+        Me.ClientSize = New System.Drawing.Size(596, 475)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.spnFrozen)
+        Me.Controls.Add(Me.uiBtnEdit)
+        Me.Controls.Add(Me.chkAutoSize)
+        Me.Controls.Add(Me.uiBtnOK)
+        Me.Controls.Add(Me.uiBtnMoveDown)
+        Me.Controls.Add(Me.uiBtnMoveUp)
+        Me.Controls.Add(Me.uiBtnRemove)
+        Me.Controls.Add(Me.uiBtnAdd)
+        Me.Controls.Add(Me.lbAvail)
+        Me.Controls.Add(Me.lbVisible)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmSelectColumns"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Customize Columns"
+        Me.Controls.SetChildIndex(Me.Label1, 0)
+        Me.Controls.SetChildIndex(Me.Label2, 0)
+        Me.Controls.SetChildIndex(Me.lbVisible, 0)
+        Me.Controls.SetChildIndex(Me.lbAvail, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnAdd, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnRemove, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnMoveUp, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnMoveDown, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnOK, 0)
+        Me.Controls.SetChildIndex(Me.chkAutoSize, 0)
+        Me.Controls.SetChildIndex(Me.uiBtnEdit, 0)
+        Me.Controls.SetChildIndex(Me.spnFrozen, 0)
+        Me.Controls.SetChildIndex(Me.Label3, 0)
+        Me.Controls.SetChildIndex(Me.pnlBottonMaster, 0)
+        CType(Me.chkAutoSize.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spnFrozen, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class
