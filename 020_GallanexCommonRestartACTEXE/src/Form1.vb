@@ -190,6 +190,35 @@ Public Class Form1
             MessageBox.Show(ex.Message, "Starter", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
+    ''' <summary>
+    ''' The add-ons carry their version in the file name (Gallanex.Common.Views.v10.dll). A DLL is old
+    ''' once the same name with a higher version (Gallanex.Common.Views.v12.dll) sits beside it in the
+    ''' Plugins folder, where this program runs; old ones are deleted. A file that can't be deleted stays.
+    ''' </summary>
     Private Sub CleanUpOldDLLFiles()
+        Try
+            Dim versioned As New System.Text.RegularExpressions.Regex("^(Gallanex\..+)\.v(\d+)\.dll$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+            Dim newest As New Dictionary(Of String, Integer)
+            Dim files As String() = Directory.GetFiles(System.Windows.Forms.Application.StartupPath, "*.dll")
+            For Each sFile As String In files
+                Dim m = versioned.Match(Path.GetFileName(sFile))
+                If m.Success Then
+                    Dim sName As String = m.Groups(1).Value.ToUpper
+                    Dim iVersion As Integer = CInt(m.Groups(2).Value)
+                    If Not newest.ContainsKey(sName) OrElse newest(sName) < iVersion Then newest(sName) = iVersion
+                End If
+            Next
+            For Each sFile As String In files
+                Dim m = versioned.Match(Path.GetFileName(sFile))
+                If m.Success AndAlso CInt(m.Groups(2).Value) < newest(m.Groups(1).Value.ToUpper) Then
+                    Try
+                        File.Delete(sFile)
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Starter", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 End Class

@@ -7,7 +7,7 @@ Namespace CustomControls
 ''' Be sure to set the properity Text Rendering Default
 ''' </summary>
 ''' <remarks></remarks>
-Public Class FormGallanex : Inherits System.Windows.Forms.Form
+Partial Public Class FormGallanex : Inherits System.Windows.Forms.Form
 
 
     ''' <summary>

@@ -6,7 +6,7 @@ Namespace CustomControls
 ''' Base form that can be moved by dragging its panels, labels and group controls, not only the
 ''' title bar.
 ''' </summary>
-Public Class FormGallanex
+Partial Public Class FormGallanex
     Dim dragging As Boolean
     Dim start_point As Point
     Dim resizing As Boolean
@@ -71,6 +71,19 @@ Public Class FormGallanex
             End If
         End If
         MyBase.OnControlAdded(e)
+    End Sub
+    Private Sub Form_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            dragging = True
+            If Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+                start_point = New Point(e.X, e.Y)
+            Else
+                start_point = New Point(e.X + SystemInformation.FrameBorderSize.Width, e.Y + SystemInformation.CaptionHeight + SystemInformation.FrameBorderSize.Width)
+            End If
+            StickWindow()
+        Else
+            dragging = False
+        End If
     End Sub
     Private Sub Form_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         dragging = False

@@ -1,0 +1,24 @@
+// Stand-in for DevComponents.DotNetBar.ElementStyle: keeps the style values that forms set.
+namespace DevComponents.DotNetBar
+{
+    public class ElementStyle
+    {
+        public eColorSchemePart BackColor2SchemePart { get; set; }
+        public int BackColorGradientAngle { get; set; }
+        public eColorSchemePart BackColorSchemePart { get; set; }
+        public eStyleBorderType BorderBottom { get; set; }
+        public int BorderBottomWidth { get; set; }
+        public eColorSchemePart BorderColorSchemePart { get; set; }
+        public eStyleBorderType BorderLeft { get; set; }
+        public int BorderLeftWidth { get; set; }
+        public eStyleBorderType BorderRight { get; set; }
+        public int BorderRightWidth { get; set; }
+        public eStyleBorderType BorderTop { get; set; }
+        public int BorderTopWidth { get; set; }
+        public int CornerDiameter { get; set; }
+        public eCornerType CornerType { get; set; }
+        public eStyleTextAlignment TextAlignment { get; set; }
+        public eColorSchemePart TextColorSchemePart { get; set; }
+        public eStyleTextAlignment TextLineAlignment { get; set; }
+    }
+}

@@ -1,0 +1,5 @@
+// Stand-in for DevComponents.DotNetBar.eColorSchemePart.
+namespace DevComponents.DotNetBar
+{
+    public enum eColorSchemePart { None, PanelBackground, PanelBackground2, PanelBorder, PanelText }
+}

@@ -1,0 +1,5 @@
+// Stand-in for DevComponents.DotNetBar.eCornerType.
+namespace DevComponents.DotNetBar
+{
+    public enum eCornerType { Square, Rounded }
+}
