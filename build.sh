@@ -16,6 +16,6 @@ for proj in tests/*/*.??proj; do
   xvfb-run -a dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$log" || status=1
 done
 # One closing line over all test projects.
-awk -F'[:,]' '/(Passed|Failed)! +- Failed:/ { f += $3; p += $5 } END { printf "%d passed, %d failed\n", p, f }' "$log"
+awk -F'[:,]' '/(Passed|Failed)! +- Failed:/ { f += $2; p += $4 } END { printf "%d passed, %d failed\n", p, f }' "$log"
 rm -f "$log"
 exit $status
