@@ -1,3 +1,4 @@
+Imports ComponentModel = System.ComponentModel
 Imports Act.Framework
 Imports Janus.Windows.UI.Tab
 Imports Gallanex.Common.Utilities

@@ -1,3 +1,4 @@
+Imports ComponentModel = System.ComponentModel
 Imports Janus.Windows
 Imports Janus.Windows.UI
 Imports Janus.Windows.UI.CommandBars

@@ -10,6 +10,7 @@ Public NotInheritable Class frmAboutBox
     Inherits System.Windows.Forms.Form
 
     Dim Preferences As Preferences
+    Dim AssemblyInfo As New AssemblyInfo
     Friend HostApplication As Act.UI.ActApplication
     Friend HostFramework As Act.Framework.ActFramework
 

@@ -127,7 +127,7 @@ Public NotInheritable Class frmAboutBox
 
             ' No is the default button, so pressing Enter does not start the run.
             If MessageBox.Show("Create " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities for " & Me.lstUsers.SelectedItems.Count.ToString & " selected users?", "Gallanex", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                Dim frmProgress As New frmProgressBar
+                Dim frmProgress As New frmProgressBarwithTitle
                 frmProgress.Text = "Creating activities"
                 frmProgress.Visible = True
                 frmProgress.ProgressBar1.Value = 0

@@ -5,6 +5,7 @@ Public NotInheritable Class frmAboutBox
     Friend HostApplication As Act.UI.ActApplication
     Friend HostFramework As Act.Framework.ActFramework
     Private Preferences As Preferences
+    Private AssemblyInfo As New AssemblyInfo
 
     ''' <summary>
     ''' Keeps the host objects and the preference store used when loading and saving the startup

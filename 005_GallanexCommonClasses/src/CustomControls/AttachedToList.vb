@@ -1,3 +1,4 @@
+Imports ComponentModel = System.ComponentModel
 Imports Act.Framework.Contacts
 Imports Act.Framework.Groups
 Imports Act.Framework.Companies

@@ -1,3 +1,4 @@
+Imports ComponentModel = System.ComponentModel
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Drawing.Design

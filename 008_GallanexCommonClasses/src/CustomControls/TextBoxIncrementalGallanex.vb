@@ -1,3 +1,4 @@
+Imports ComponentModel = System.ComponentModel
 Imports Act.Framework
 Imports Act.Framework.MutableEntities
 Imports Act.Framework.CustomEntities

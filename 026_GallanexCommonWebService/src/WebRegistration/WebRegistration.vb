@@ -147,7 +147,7 @@ Namespace WebRegistration
         '''<remarks/>
         Public Sub New()
             MyBase.New
-            Me.Url = "http://www.service.example/WebRegistration.asmx"
+            Me.Url = Global.Gallanex.Common.WebService.My.MySettings.Default.Gallanex_Common_WebService_WebRegistration_WebRegistration
             ' Assigning Me.Url goes through the shadowed Url setter, so its credential check also
             ' runs during construction.
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then

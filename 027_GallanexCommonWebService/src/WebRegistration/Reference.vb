@@ -922,6 +922,7 @@ Namespace WebRegistration
         End Property
     End Class
 
+#If False Then ' These three are built once, from 026's WebRegistration\Reference.2.vb (the same classes).
     ''' <summary>
     ''' Subscription status result, a DataTable at index 0 rather than a String.
     ''' </summary>
@@ -1003,6 +1004,7 @@ Namespace WebRegistration
         End Property
     End Class
 
+#End If
     ''' <summary>
     ''' Result of the getlastUsed call, a DataSet at index 0.
     ''' </summary>

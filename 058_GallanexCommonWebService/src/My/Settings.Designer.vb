@@ -44,9 +44,10 @@ Namespace My
             End Get
         End Property
         
+        ' The service addresses point at this machine: the registration service stand-in (stubs/RegistrationService).
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://www.product-site.example/webregistration.asmx"),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/WebRegistration.asmx"),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl)>  _
         Public ReadOnly Property Gallanex_Common_WebService_WebRegistration_WebRegistration() As String
             Get
@@ -66,11 +67,21 @@ Namespace My
         
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://www.vendor-site.example/webregistration.asmx"),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/WebRegistration.asmx"),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl)>  _
         Public ReadOnly Property Gallanex_Common_WebService_ZennoZa_WebRegistration() As String
             Get
                 Return CType(Me("Gallanex_Common_WebService_ZennoZa_WebRegistration"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/WebRegistration.asmx"),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl)>  _
+        Public ReadOnly Property Gallanex_Common_WebService_v3_selvaza_WebRegistration() As String
+            Get
+                Return CType(Me("Gallanex_Common_WebService_v3_selvaza_WebRegistration"),String)
             End Get
         End Property
     End Class

@@ -4,6 +4,7 @@ Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
 Namespace WebRegistration
+#If False Then ' These are built once, from 026's WebRegistration\Reference.vb (the same classes); only the four that follow are 064's own.
     
     ''' <summary>
     ''' Passes the outcome of the asynchronous unregister call to its completion handler. The base
@@ -103,6 +104,7 @@ Namespace WebRegistration
         End Property
     End Class
     
+#End If
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.4927"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -214,6 +216,7 @@ Namespace WebRegistration
         End Property
     End Class
     
+#If False Then ' The rest is built once, from 026's and 027's WebRegistration files (the same classes).
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.4927"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -777,4 +780,5 @@ Namespace WebRegistration
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.4927")>  _
     Public Delegate Sub CalendarViewPlus10RegisterProductCompletedEventHandler(ByVal sender As Object, ByVal e As CalendarViewPlus10RegisterProductCompletedEventArgs)
     
+#End If
 End Namespace

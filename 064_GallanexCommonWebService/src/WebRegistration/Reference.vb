@@ -2,6 +2,7 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
+#If False Then ' The registration service's delegates are built once, from 026's WebRegistration\Reference.2.vb (the same delegates).
 Namespace WebRegistration
 
     ''' <summary>
@@ -102,6 +103,7 @@ Namespace WebRegistration
     Public Delegate Sub TrialRegistrationCompletedEventHandler(ByVal sender As Object, ByVal e As TrialRegistrationCompletedEventArgs)
 
 End Namespace
+#End If
 
 Namespace _selvaza
 

@@ -44,5 +44,15 @@ Namespace My.Resources
                 resourceCulture = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' The ACT! plug-in picture of the registration forms; the image is not in the sources, a blank
+        ''' placeholder stands for it.
+        ''' </summary>
+        Friend ReadOnly Property Act_Plugin() As Global.System.Drawing.Bitmap
+            Get
+                Return New Global.System.Drawing.Bitmap(48, 48)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -1,0 +1,31 @@
+''' <summary>
+''' The plug-in the host loads: a Tools menu item that opens the form (an activity for every contact of
+''' the current lookup, for the chosen users) with the host's application and framework.
+''' </summary>
+Public Class SDKExample
+    Implements Act.UI.IPlugin
+
+    Public Const ACT_URN_Name As String = "act-ui://com.act/application/menu/tools/CreateMultipleActivities"
+    Friend HostApplication As Act.UI.ActApplication
+    Friend Shared AssemblyInfo As New AssemblyInfo
+
+    Public Sub OnLoad(ByVal App As Act.UI.ActApplication) Implements Act.UI.IPlugin.OnLoad
+        HostApplication = App
+        AddHandler HostApplication.AfterLogon, AddressOf HostApplicationAfterLogon
+    End Sub
+
+    Public Sub OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad
+    End Sub
+
+    Private Sub HostApplicationAfterLogon(ByVal Sender As Object, ByVal e As EventArgs)
+        Dim Menus As Act.UI.Core.CommandBar = HostApplication.Explorer.CommandBarCollection("Connected Menus")
+        If Menus.ControlCollection(ACT_URN_Name) Is Nothing Then Menus.ControlCollection(ACT_URN_Name.Substring(0, ACT_URN_Name.LastIndexOf("/"))).AddSubItem(New Act.UI.Core.CommandBarButton(AssemblyInfo.Product & "...", AssemblyInfo.Product, Nothing, ACT_URN_Name, Nothing, Nothing))
+        HostApplication.RegisterCommand(ACT_URN_Name, AddressOf OpenAbout, Act.UI.RegisterType.Normal)
+    End Sub
+
+    Public Sub OpenAbout()
+        Dim frm As New frmAboutBox(HostApplication, HostApplication.ActFramework)
+        frm.ShowDialog(HostApplication)
+    End Sub
+
+End Class

@@ -1,0 +1,17 @@
+// Stand-in for Act.Framework.Contacts.ContactList: a list of contacts (a lookup's result).
+using System.Collections;
+using System.Collections.Generic;
+
+namespace Act.Framework.Contacts
+{
+    public class ContactList : IEnumerable
+    {
+        internal readonly List<Contact> Items;
+
+        internal ContactList(IEnumerable<Contact> contacts) { Items = new List<Contact>(contacts); }
+
+        public int Count { get { return Items.Count; } }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}

@@ -1,0 +1,33 @@
+// Stand-in for Act.Framework.Contacts.ContactManager: the contacts of the database.
+using System.Collections.Generic;
+using System.Data;
+
+namespace Act.Framework.Contacts
+{
+    public class ContactManager
+    {
+        private readonly ActFramework framework;
+
+        internal ContactManager(ActFramework framework) { this.framework = framework; }
+
+        internal Contact Get(System.Guid id)
+        {
+            DataRow r = framework.Store.Find("Contact", id);
+            return r == null ? null : new Contact(new Record(framework.Store, "Contact", r));
+        }
+
+        /// <summary>All contacts, in the order of the database.</summary>
+        internal ContactList GetAll()
+        {
+            List<Contact> all = new List<Contact>();
+            foreach (DataRow r in framework.Store.Table("Contact").Rows)
+                all.Add(new Contact(new Record(framework.Store, "Contact", r)));
+            return new ContactList(all);
+        }
+
+        /// <summary>The contact record of the user logged on.</summary>
+        public Contact GetMyRecord() { return Get(framework.CurrentUser.ContactID); }
+
+        public ContactList GetContactAsContactList(Contact contact) { return new ContactList(new[] { contact }); }
+    }
+}

@@ -1,0 +1,56 @@
+// Part of the ACT! stand-in (no ACT! type): the database of the stand-in, typed tables read from and
+// written back to an XML data file (sample.xml ships beside Act.dll).
+using System;
+using System.Data;
+
+namespace Act.Framework
+{
+    internal class DataStore
+    {
+        internal readonly DataSet Data = new DataSet("ActDatabase");
+        internal readonly string Path;
+
+        internal DataStore(string path)
+        {
+            Path = path;
+            AddTable("User", "Name", "Role", "ContactID:Guid");
+            AddTable("Contact", "FullName", "Company", "Phone", "Email", "City");
+            AddTable("Company", "Name", "Phone", "City");
+            AddTable("Group", "Name", "Description", "ContactIDs");
+            AddTable("Opportunity", "Name", "Stage", "Amount:Decimal", "ContactID:Guid");
+            AddTable("Activity", "TypeName", "Priority", "StartTime:DateTime", "EndTime:DateTime", "Regarding",
+                     "Details", "Location", "IsCleared:Boolean", "IsAlarmed:Boolean", "IsTimeless:Boolean",
+                     "UseAllDayBanner:Boolean", "OrganizerID:Guid", "ContactIDs", "RecurCount:Int32");
+            AddTable("ActivityType", "Name");
+            AddTable("Priority", "Name");
+            Data.ReadXml(path, XmlReadMode.IgnoreSchema);
+            Data.AcceptChanges();
+        }
+
+        private void AddTable(string name, params string[] columns)
+        {
+            DataTable t = Data.Tables.Add(name);
+            t.Columns.Add("ID", typeof(Guid));
+            foreach (string c in columns)
+            {
+                string[] p = c.Split(':');
+                t.Columns.Add(p[0], p.Length > 1 ? Type.GetType("System." + p[1]) : typeof(string));
+            }
+        }
+
+        internal DataTable Table(string name) { return Data.Tables[name]; }
+
+        internal DataRow Find(string table, Guid id)
+        {
+            foreach (DataRow r in Table(table).Rows)
+                if (r.RowState != DataRowState.Deleted && r["ID"] is Guid && (Guid)r["ID"] == id) return r;
+            return null;
+        }
+
+        internal void Save()
+        {
+            Data.AcceptChanges();
+            Data.WriteXml(Path, XmlWriteMode.IgnoreSchema);
+        }
+    }
+}

@@ -1,0 +1,27 @@
+// Stand-in for Act.Framework.Lookups.ContactLookup: a lookup of contacts by criteria.
+using System.Collections.Generic;
+
+namespace Act.Framework.Lookups
+{
+    public class ContactLookup
+    {
+        private readonly Criteria[] criteria;
+
+        internal ContactLookup(Criteria[] criteria) { this.criteria = criteria; }
+
+        public Criteria[] GetLookupCriteria() { return criteria; }
+
+        /// <summary>The contacts that meet every criterion.</summary>
+        internal Act.Framework.Contacts.ContactList Run(ActFramework framework)
+        {
+            List<Act.Framework.Contacts.Contact> found = new List<Act.Framework.Contacts.Contact>();
+            foreach (Act.Framework.Contacts.Contact c in framework.Contacts.GetAll())
+            {
+                bool ok = true;
+                foreach (Criteria k in criteria) if (!k.Matches(c.Record)) ok = false;
+                if (ok) found.Add(c);
+            }
+            return new Act.Framework.Contacts.ContactList(found);
+        }
+    }
+}

@@ -1,0 +1,68 @@
+// Part of the ACT! stand-in (no ACT! type): one row of the stand-in's database. Field values set on the
+// record wait until Update() writes them to the row and saves the data file.
+using System;
+using System.Collections.Generic;
+using System.Data;
+
+namespace Act.Framework
+{
+    internal class Record
+    {
+        internal readonly DataStore Store;
+        internal readonly string Table;
+        internal DataRow Row;
+        internal readonly Dictionary<string, object> Pending = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+
+        internal Record(DataStore store, string table, DataRow row)
+        {
+            Store = store; Table = table; Row = row;
+        }
+
+        internal Guid ID { get { return Row == null ? Guid.Empty : (Guid)Row["ID"]; } }
+
+        internal object Get(string field)
+        {
+            object v;
+            if (Pending.TryGetValue(field, out v)) return v;
+            if (Row == null || !Row.Table.Columns.Contains(field)) return null;
+            v = Row[field];
+            return v == DBNull.Value ? null : v;
+        }
+
+        internal T Get<T>(string field, T empty)
+        {
+            object v = Get(field);
+            return v == null ? empty : (T)Convert.ChangeType(v, typeof(T));
+        }
+
+        internal void Set(string field, object value) { Pending[field] = value; }
+
+        /// <summary>Raised after the record is written to the data file.</summary>
+        internal event EventHandler Saved;
+
+        internal void Update()
+        {
+            DataTable t = Store.Table(Table);
+            if (Row == null)
+            {
+                Row = t.NewRow();
+                Row["ID"] = Guid.NewGuid();
+                t.Rows.Add(Row);
+            }
+            foreach (KeyValuePair<string, object> p in Pending)
+            {
+                if (!t.Columns.Contains(p.Key)) t.Columns.Add(p.Key, p.Value == null ? typeof(string) : p.Value.GetType());
+                Row[p.Key] = p.Value ?? DBNull.Value;
+            }
+            Pending.Clear();
+            Store.Save();
+            if (Saved != null) Saved(this, EventArgs.Empty);
+        }
+
+        internal void Delete()
+        {
+            Row.Delete();
+            Store.Save();
+        }
+    }
+}

@@ -1,0 +1,11 @@
+// Stand-in for Act.Framework.Roles.RoleManager: the roles users can have.
+namespace Act.Framework.Roles
+{
+    public class RoleManager
+    {
+        internal RoleManager() { }
+
+        public Role Role_Administrator { get { return new Role("Administrator"); } }
+        public Role Role_Manager { get { return new Role("Manager"); } }
+    }
+}

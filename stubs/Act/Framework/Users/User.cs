@@ -1,0 +1,22 @@
+// Stand-in for Act.Framework.Users.User: a user of the database, with a role and a contact record.
+using System;
+
+namespace Act.Framework.Users
+{
+    public class User
+    {
+        internal readonly Record Record;
+
+        internal User(Record record) { Record = record; }
+
+        public Guid ID { get { return Record.ID; } }
+
+        public string Name { get { return Record.Get<string>("Name", ""); } }
+
+        public Act.Framework.Roles.Role Role { get { return new Act.Framework.Roles.Role(Record.Get<string>("Role", "Standard")); } }
+
+        internal Guid ContactID { get { return Record.Get<Guid>("ContactID", Guid.Empty); } }
+
+        public override string ToString() { return Name; }
+    }
+}

@@ -1,0 +1,32 @@
+// Stand-in for Act.Framework.Users.UserManager: the users of the database.
+using System.Collections.Generic;
+using System.Data;
+
+namespace Act.Framework.Users
+{
+    public class UserManager
+    {
+        private readonly ActFramework framework;
+
+        internal UserManager(ActFramework framework) { this.framework = framework; }
+
+        public User[] Users
+        {
+            get
+            {
+                List<User> all = new List<User>();
+                foreach (DataRow r in framework.Store.Table("User").Rows)
+                    all.Add(new User(new Record(framework.Store, "User", r)));
+                return all.ToArray();
+            }
+        }
+
+        /// <summary>The user whose contact record this is, or null.</summary>
+        public User GetUser(Act.Framework.Contacts.Contact contact)
+        {
+            foreach (User u in Users)
+                if (contact != null && u.ContactID == contact.Record.ID) return u;
+            return null;
+        }
+    }
+}

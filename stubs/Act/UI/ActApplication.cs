@@ -1,0 +1,258 @@
+// Stand-in for Act.UI.ActApplication: ACT!'s main window. Its menus and command bars (Explorer) hold
+// the items plug-ins add by URN; menu items run the command registered for their URN. It logs on to a
+// data file (raising AfterLogon), shows views (ViewLoaded, CurrentViewChanged) and keeps the current
+// records (ApplicationState).
+using System;
+using System.Collections.Generic;
+using System.Windows.Forms;
+using Act.UI.Core;
+
+namespace Act.UI
+{
+    public class ActApplication : Form
+    {
+        internal const string UrnMenu = "act-ui://com.act/application/menu";
+        internal const string UrnPrint = UrnMenu + "/file/print";
+
+        private readonly Dictionary<string, CommandHandler> commands = new Dictionary<string, CommandHandler>(StringComparer.OrdinalIgnoreCase);
+        private readonly MenuStrip menu = new MenuStrip { Name = "menuStrip" };
+        private readonly Panel viewPanel = new Panel { Name = "viewPanel", Dock = DockStyle.Fill };
+        private readonly FlowLayoutPanel navBar = new FlowLayoutPanel { Name = "navBar", Dock = DockStyle.Left, Width = 120, FlowDirection = FlowDirection.TopDown };
+        private readonly List<ToolStrip> toolBars = new List<ToolStrip>();
+        private readonly StatusStrip status = new StatusStrip();
+        internal CalendarViewMode CalendarMode = CalendarViewMode.Day;
+
+        public event EventHandler AfterLogon;
+        public event EventHandler BeforeLogoff;
+        public event EventHandler CurrentViewChanged;
+        public event ViewEventHandler ViewLoaded;
+
+        public Act.Framework.ActFramework ActFramework { get; private set; }
+        public ActApplicationState ApplicationState { get; private set; }
+        public ActExplorer Explorer { get; private set; }
+        public Control CurrentView { get; private set; }
+        public string CurrentViewName { get { ActView v = CurrentView as ActView; return v == null ? "" : v.ViewName; } }
+
+        public UIResourceManager UIResourceManager { get; private set; }
+        public UIDashboardManager UIDashboardManager { get; private set; }
+        public UIReportManager UIReportManager { get; private set; }
+        public UIActivityManager UIActivityManager { get; private set; }
+        public UICompanyManager UICompanyManager { get; private set; }
+        public UIContactManager UIContactManager { get; private set; }
+        public UIGroupManager UIGroupManager { get; private set; }
+        public UIOpportunityManager UIOpportunityManager { get; private set; }
+        public UILookupManager UILookupManager { get; private set; }
+
+        public ActApplication()
+        {
+            Text = "ACT! (stand-in)";
+            ClientSize = new System.Drawing.Size(900, 600);
+            ActFramework = new Act.Framework.ActFramework();
+            ApplicationState = new ActApplicationState();
+            Explorer = new ActExplorer();
+            UIResourceManager = new UIResourceManager(this);
+            UIDashboardManager = new UIDashboardManager(this);
+            UIReportManager = new UIReportManager(this);
+            UIActivityManager = new UIActivityManager(this);
+            UICompanyManager = new UICompanyManager(this);
+            UIContactManager = new UIContactManager(this);
+            UIGroupManager = new UIGroupManager(this);
+            UIOpportunityManager = new UIOpportunityManager(this);
+            UILookupManager = new UILookupManager(this);
+
+            CommandBar menus = new CommandBar("Connected Menus");
+            Explorer.CommandBarCollection.Bars.Add(menus);
+            CommandBar reports = new CommandBar("Reports");
+            Explorer.CommandBarCollection.Bars.Add(reports);
+            CommandBarControl root = new CommandBarControl("", UrnMenu);
+            menus.ControlCollection.Items.Add(root);
+            string[][] items =
+            {
+                new[] { "file", "&File", "print:Print...", "printcurrentwindow:Print Current Screen...", "printselected:Print Selected...", "exit:E&xit" },
+                new[] { "view", "&View", "contacts:Contacts", "contactlist:Contact List", "companies:Companies", "groups:Groups", "opportunities:Opportunity List", "calendarday:Daily Calendar", "calendarweek:Weekly Calendar", "calendarmonth:Monthly Calendar", "tasklist:Task List", "home:Home", "dashboard:Dashboard" },
+                new[] { "lookup", "&Lookup", "allcontacts:All Contacts", "advanced:Advanced Query..." },
+                new[] { "write", "&Write", "mailmerge:Mail Merge..." },
+                new[] { "report", "&Reports", "reportlist:Report List", "contactreport:Contact Report..." },
+                new[] { "tools", "&Tools" },
+                new[] { "help", "&Help", "about:About ACT!" },
+            };
+            foreach (string[] m in items)
+            {
+                CommandBarControl top = new CommandBarControl(m[1], UrnMenu + "/" + m[0]);
+                root.AddSubItem(top);
+                for (int i = 2; i < m.Length; i++)
+                {
+                    string[] p = m[i].Split(':');
+                    top.AddSubItem(new CommandBarButton(p[1], p[1], null, top.Urn + "/" + p[0], null, null));
+                }
+            }
+            reports.ControlCollection.Items.Add(new CommandBarButton("Run Report", "Run Report", null, "act-ui://com.act/application/reports/run", null, null));
+            reports.ControlCollection.Items.Add(new CommandBarButton("Edit Report", "Edit Report", null, "act-ui://com.act/application/reports/edit", null, null));
+            RegisterBuiltInCommands();
+
+            foreach (string[] nav in new[] { new[] { "Contacts", "view/contacts" }, new[] { "Groups", "view/groups" }, new[] { "Companies", "view/companies" },
+                                              new[] { "Calendar", "view/calendarday" }, new[] { "Task List", "view/tasklist" }, new[] { "Opportunities", "view/opportunities" }, new[] { "Reports", "report/reportlist" } })
+            {
+                string urn = UrnMenu + "/" + nav[1];
+                Button b = new Button { Text = nav[0], Width = 110, Name = "nav" + nav[0].Replace(" ", "") };
+                b.Click += delegate { ExecuteCommand(urn); };
+                navBar.Controls.Add(b);
+            }
+            Controls.Add(viewPanel);
+            Controls.Add(navBar);
+            Controls.Add(status);
+            Controls.Add(menu);
+            MainMenuStrip = menu;
+            CommandBarControl.AnyChanged += CommandBarsChanged;
+            BuildMenus();
+        }
+
+        private void RegisterBuiltInCommands()
+        {
+            string v = UrnMenu + "/view/";
+            commands[UrnPrint] = delegate { using (Form f = new Act.UI.Print.QuickPrintOptions(CurrentViewName)) f.ShowDialog(this); };
+            commands[UrnMenu + "/file/exit"] = delegate { Close(); };
+            commands[v + "contacts"] = delegate { UIContactManager.ShowDetailView(); };
+            commands[v + "contactlist"] = delegate { UIContactManager.ShowListView(); };
+            commands[v + "companies"] = delegate { UICompanyManager.ShowListView(); };
+            commands[v + "groups"] = delegate { UIGroupManager.ShowListView(); };
+            commands[v + "opportunities"] = delegate { UIOpportunityManager.ShowOpportunityView(""); };
+            commands[v + "calendarday"] = delegate { UIActivityManager.ShowCalendarDay(""); };
+            commands[v + "calendarweek"] = delegate { UIActivityManager.ShowCalendarWeek(""); };
+            commands[v + "calendarmonth"] = delegate { UIActivityManager.ShowCalendarMonth(""); };
+            commands[v + "tasklist"] = delegate { UIActivityManager.DefaultView(); };
+            commands[v + "home"] = delegate { UIResourceManager.ShowHomePage(); };
+            commands[v + "dashboard"] = delegate { UIDashboardManager.ShowDashboardView(); };
+            commands[UrnMenu + "/report/reportlist"] = delegate { UIReportManager.ShowView(); };
+            commands[UrnMenu + "/lookup/allcontacts"] = delegate { SetContactLookup(null); };
+            commands[UrnMenu + "/lookup/advanced"] = delegate { UILookupManager.ShowAdvancedQuery(null); };
+            commands[UrnMenu + "/help/about"] = delegate { MessageBox.Show(this, "ACT! stand-in: the host of the plug-ins.", "About"); };
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            CommandBarControl.AnyChanged -= CommandBarsChanged;
+            base.Dispose(disposing);
+        }
+
+        private void CommandBarsChanged(object sender, EventArgs e) { BuildMenus(); }
+
+        /// <summary>Shows the "Connected Menus" bar as the menu strip and the other bars as tool strips.</summary>
+        private void BuildMenus()
+        {
+            menu.Items.Clear();
+            CommandBar menus = Explorer.CommandBarCollection["Connected Menus"];
+            foreach (CommandBarControl top in menus.ControlCollection[UrnMenu].SubItems)
+                if (top.IsVisible) menu.Items.Add(MenuItem(top));
+            foreach (ToolStrip t in toolBars) { Controls.Remove(t); t.Dispose(); }
+            toolBars.Clear();
+            foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)
+            {
+                if (bar == menus || (bar.Name == "Reports" && CurrentViewName != "Act.UI.IReportListView")) continue;
+                ToolStrip strip = new ToolStrip { Name = bar.Name };
+                foreach (CommandBarControl c in bar.ControlCollection)
+                    if (c.IsVisible) strip.Items.Add(MenuItem(c));
+                toolBars.Add(strip);
+                Controls.Add(strip);
+                strip.BringToFront();
+                viewPanel.BringToFront();
+            }
+        }
+
+        private ToolStripMenuItem MenuItem(CommandBarControl c)
+        {
+            ToolStripMenuItem item = new ToolStripMenuItem(c.Text) { Name = c.Urn, Enabled = c.Enabled, ToolTipText = c.Text };
+            if (c.Icon != null) item.Image = c.Icon.ToBitmap();
+            foreach (CommandBarControl sub in c.SubItems)
+            {
+                if (!sub.IsVisible) continue;
+                if (sub.HasSeparator && item.DropDownItems.Count > 0) item.DropDownItems.Add(new ToolStripSeparator());
+                item.DropDownItems.Add(MenuItem(sub));
+            }
+            if (c.SubItems.Length == 0)
+            {
+                string urn = c.Urn;
+                item.Click += delegate { ExecuteCommand(urn); };
+            }
+            return item;
+        }
+
+        /// <summary>Runs the command registered for a URN (nothing when none is).</summary>
+        internal void ExecuteCommand(string urn)
+        {
+            CommandHandler h;
+            if (commands.TryGetValue(urn, out h)) h(urn);
+        }
+
+        public void RegisterCommand(string urn, CommandHandler handler, RegisterType type) { commands[urn] = handler; }
+
+        public void RevokeCommand(string urn) { commands.Remove(urn); }
+
+        /// <summary>Logs on to a data file as a user: opens the records, raises AfterLogon and shows the contact detail view.</summary>
+        public void Logon(string databaseFile, string userName, string password)
+        {
+            ActFramework.LogOn(databaseFile, userName, password);
+            ActFramework.Activities.Changed += delegate { if (CurrentViewName == "Act.UI.ICalendarView" || CurrentViewName == "Act.UI.ITaskView") RefreshView(CurrentViewName); };
+            ApplicationState.CurrentCompany = First(ActFramework.Companies.GetAll());
+            ApplicationState.CurrentGroup = First(ActFramework.Groups.GetAll());
+            ApplicationState.CurrentOpportunity = First(ActFramework.Opportunities.GetAll());
+            SetContactLookup(null);
+            ApplicationState.CurrentContact = ActFramework.Contacts.GetMyRecord();
+            status.Items.Clear();
+            status.Items.Add("Database: " + ActFramework.CurrentDatabase + "   User: " + ActFramework.CurrentUser.Name);
+            if (AfterLogon != null) AfterLogon(this, EventArgs.Empty);
+            UIContactManager.ShowDetailView();
+        }
+
+        /// <summary>Raises BeforeLogoff and closes the database.</summary>
+        public void Logoff()
+        {
+            if (BeforeLogoff != null) BeforeLogoff(this, EventArgs.Empty);
+            ActFramework.LogOff();
+            SetView(null);
+        }
+
+        private static T First<T>(List<T> list) where T : class { return list.Count > 0 ? list[0] : null; }
+
+        /// <summary>Makes a lookup current (null: all contacts) and shows its contacts.</summary>
+        internal void SetContactLookup(Act.Framework.Lookups.ContactLookup lookup)
+        {
+            if (lookup == null)
+            {
+                ApplicationState.CurrentContactQuery = new UILookupManager.SimpleContactQuery();
+                ApplicationState.CurrentContactList = ActFramework.Contacts.GetAll();
+            }
+            else
+            {
+                ApplicationState.CurrentContactQuery = lookup;
+                ApplicationState.CurrentContactList = lookup.Run(ActFramework);
+            }
+            if (ApplicationState.CurrentContactList.Count > 0) ApplicationState.CurrentContact = ApplicationState.CurrentContactList.Items[0];
+            if (CurrentView != null) UIContactManager.ShowListView();
+        }
+
+        /// <summary>Shows a view by the name of its ACT! interface; raises ViewLoaded and CurrentViewChanged.</summary>
+        internal void ShowView(string viewName)
+        {
+            ActView view = new ActView(this, viewName);
+            SetView(view);
+            if (ViewLoaded != null) ViewLoaded(this, new ViewEventArgs(view));
+            if (CurrentViewChanged != null) CurrentViewChanged(this, EventArgs.Empty);
+        }
+
+        private void SetView(Control view)
+        {
+            viewPanel.Controls.Clear();
+            if (CurrentView != null) CurrentView.Dispose();
+            CurrentView = view;
+            if (view != null) viewPanel.Controls.Add(view);
+            BuildMenus();
+        }
+
+        /// <summary>Shows the named view again from the records (when it is the current one).</summary>
+        public void RefreshView(string viewName)
+        {
+            if (CurrentView != null && viewName == CurrentViewName) SetView(new ActView(this, viewName));
+        }
+    }
+}

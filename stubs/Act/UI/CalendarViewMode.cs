@@ -1,0 +1,5 @@
+// Stand-in for Act.UI.CalendarViewMode: the span the calendar shows.
+namespace Act.UI
+{
+    public enum CalendarViewMode { Day, Week, WorkWeek, Month }
+}

@@ -1,0 +1,12 @@
+// Stand-in for Act.UI.Core.CommandBarButton: a menu or command bar item that runs the command of its URN.
+namespace Act.UI.Core
+{
+    public class CommandBarButton : CommandBarControl
+    {
+        public string ToolTip { get; private set; }
+
+        public CommandBarButton(string text, string toolTip, string category, string urn,
+                                System.Drawing.Image largeImage, System.Drawing.Image smallImage)
+            : base(text, urn) { ToolTip = toolTip; }
+    }
+}

@@ -1,0 +1,55 @@
+// Stand-in for Act.UI.Core.CommandBarControl: an item of a menu or command bar, known by its URN; it
+// holds sub-items. The main window shows every change at once.
+using System;
+using System.Collections.Generic;
+
+namespace Act.UI.Core
+{
+    public class CommandBarControl
+    {
+        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText }
+
+        /// <summary>Raised after any item changes, so that the main window shows it.</summary>
+        internal static event EventHandler AnyChanged;
+
+        private readonly List<CommandBarControl> subItems = new List<CommandBarControl>();
+        private bool isVisible = true, enabled = true;
+
+        internal CommandBarControl(string text, string urn) { Text = text; Urn = urn; }
+
+        internal string Text { get; private set; }
+        internal string Urn { get; private set; }
+
+        internal static void Changed() { if (AnyChanged != null) AnyChanged(null, EventArgs.Empty); }
+
+        public CommandBarControl[] SubItems { get { return subItems.ToArray(); } }
+
+        public void AddSubItem(CommandBarControl item) { subItems.Add(item); Changed(); }
+
+        public void AddSubItem(CommandBarControl item, int position)
+        {
+            subItems.Insert(Math.Max(0, Math.Min(position, subItems.Count)), item);
+            Changed();
+        }
+
+        public void RemoveSubItem(CommandBarControl item) { subItems.Remove(item); Changed(); }
+
+        public bool IsVisible { get { return isVisible; } set { isVisible = value; Changed(); } }
+        public bool Enabled { get { return enabled; } set { enabled = value; Changed(); } }
+        public System.Drawing.Icon Icon { get; set; }
+        public ItemDisplayStyle DisplayStyle { get; set; }
+        public bool HasSeparator { get; set; }
+
+        /// <summary>This item or the first sub-item (at any depth) with this URN.</summary>
+        internal CommandBarControl Find(string urn)
+        {
+            if (string.Equals(Urn, urn, StringComparison.OrdinalIgnoreCase)) return this;
+            foreach (CommandBarControl c in subItems)
+            {
+                CommandBarControl f = c.Find(urn);
+                if (f != null) return f;
+            }
+            return null;
+        }
+    }
+}

@@ -1,0 +1,32 @@
+// Stand-in for the control collection of an Act.UI.Core.CommandBar: its top items; an item of any depth
+// is found by URN.
+using System.Collections;
+using System.Collections.Generic;
+
+namespace Act.UI.Core
+{
+    public class CommandBarControlCollection : IEnumerable
+    {
+        internal readonly List<CommandBarControl> Items = new List<CommandBarControl>();
+
+        internal CommandBarControlCollection() { }
+
+        /// <summary>The item with this URN at any depth, or null.</summary>
+        public CommandBarControl this[string urn]
+        {
+            get
+            {
+                foreach (CommandBarControl c in Items)
+                {
+                    CommandBarControl f = c.Find(urn);
+                    if (f != null) return f;
+                }
+                return null;
+            }
+        }
+
+        internal void Add(CommandBarControl c) { Items.Add(c); CommandBarControl.Changed(); }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}

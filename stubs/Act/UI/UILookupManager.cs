@@ -1,0 +1,38 @@
+// Stand-in for Act.UI.UILookupManager: the contact lookups of the main window.
+using System.Windows.Forms;
+
+namespace Act.UI
+{
+    public class UILookupManager
+    {
+        /// <summary>A lookup of all contacts (the one current after logon).</summary>
+        public class SimpleContactQuery
+        {
+            internal SimpleContactQuery() { }
+        }
+
+        private readonly ActApplication app;
+
+        internal UILookupManager(ActApplication app) { this.app = app; }
+
+        /// <summary>The advanced query dialog: the contacts whose field holds a text become the current lookup.</summary>
+        public void ShowAdvancedQuery(Act.Framework.Lookups.Criteria[] criteria)
+        {
+            using (Form f = new Form { Text = "Advanced Query", ClientSize = new System.Drawing.Size(330, 110), FormBorderStyle = FormBorderStyle.FixedDialog })
+            {
+                ComboBox field = new ComboBox { Name = "cboField", Left = 12, Top = 12, Width = 120, DropDownStyle = ComboBoxStyle.DropDownList };
+                field.Items.AddRange(new object[] { "FullName", "Company", "City", "Phone", "Email" });
+                field.SelectedIndex = 0;
+                TextBox value = new TextBox { Name = "txtValue", Left = 140, Top = 12, Width = 175 };
+                if (criteria != null && criteria.Length > 0) { field.SelectedItem = criteria[0].FieldName; value.Text = criteria[0].Value; }
+                Button ok = new Button { Name = "btnOK", Text = "OK", Left = 150, Top = 70, DialogResult = DialogResult.OK };
+                Button cancel = new Button { Text = "Cancel", Left = 235, Top = 70, DialogResult = DialogResult.Cancel };
+                f.Controls.AddRange(new Control[] { field, value, ok, cancel });
+                f.AcceptButton = ok; f.CancelButton = cancel;
+                if (f.ShowDialog(app) == DialogResult.OK)
+                    app.SetContactLookup(new Act.Framework.Lookups.ContactLookup(
+                        new[] { new Act.Framework.Lookups.Criteria((string)field.SelectedItem, value.Text) }));
+            }
+        }
+    }
+}

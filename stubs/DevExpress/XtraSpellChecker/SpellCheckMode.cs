@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraSpellChecker.SpellCheckMode (outside code that can't be had): the type that the project's declarations name.
+namespace DevExpress.XtraSpellChecker
+{
+    public class SpellCheckMode
+    {
+    }
+}

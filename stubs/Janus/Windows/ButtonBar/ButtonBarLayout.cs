@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.ButtonBar.ButtonBarLayout: a saved button bar layout.
+namespace Janus.Windows.ButtonBar
+{
+    public class ButtonBarLayout
+    {
+    }
+}

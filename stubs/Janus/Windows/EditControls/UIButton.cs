@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.EditControls.UIButton (outside code that can't be had): the type that the project's declarations name.
+namespace Janus.Windows.EditControls
+{
+    public class UIButton : System.Windows.Forms.Button
+    {
+    }
+}

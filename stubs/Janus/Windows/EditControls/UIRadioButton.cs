@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.EditControls.UIRadioButton (outside code that can't be had): the type that the project's declarations name.
+namespace Janus.Windows.EditControls
+{
+    public class UIRadioButton : System.Windows.Forms.RadioButton
+    {
+    }
+}

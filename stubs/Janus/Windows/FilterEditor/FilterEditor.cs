@@ -1,0 +1,17 @@
+// Stands in for Janus.Windows.FilterEditor.FilterEditor: a control for building a filter; BuiltInTextsData
+// holds its customised texts.
+using System.Windows.Forms;
+
+namespace Janus.Windows.FilterEditor
+{
+    public class FilterEditor : UserControl
+    {
+        private string builtInTextsData = "";
+
+        public string BuiltInTextsData
+        {
+            get { return builtInTextsData; }
+            set { builtInTextsData = value ?? ""; }
+        }
+    }
+}

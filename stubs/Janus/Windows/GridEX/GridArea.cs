@@ -1,0 +1,15 @@
+// Stands in for Janus.Windows.GridEX.GridArea: the part of the grid under a point.
+
+namespace Janus.Windows.GridEX
+{
+    public enum GridArea
+    {
+        Nowhere,
+        Cells,
+        ColumnHeader,
+        FilterBar,
+        NewRecordRow,
+        NonClientAreaOfHeaderRow,
+        InnerControl
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.Schedule.ScheduleLayout: a saved schedule layout.
+namespace Janus.Windows.Schedule
+{
+    public class ScheduleLayout
+    {
+    }
+}

@@ -1,0 +1,38 @@
+// Stands in for Janus.Windows.TimeLine.TimeLine: a control bound to a list of items whose Fields are
+// the fields of that list; LayoutData is its saved layout text.
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Janus.Windows.TimeLine
+{
+    public class TimeLine : Control
+    {
+        private readonly List<string> fields = new List<string>();
+        private string layoutData = "";
+
+        public object DataSource { get; set; }
+
+        public string DataMember { get; set; }
+
+        public List<string> Fields
+        {
+            get { return fields; }
+        }
+
+        public string LayoutData
+        {
+            get { return layoutData; }
+            set { layoutData = value ?? ""; }
+        }
+
+        /// <summary>Reads the field names of the data source's list.</summary>
+        public void RetrieveFields()
+        {
+            fields.Clear();
+            if (DataSource != null)
+                foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(DataSource, DataMember, null))
+                    fields.Add(p.Name);
+        }
+    }
+}

@@ -1,0 +1,71 @@
+// Stands in for Janus.Windows.UI.Dock.UIPanelBase: a docking panel (or group) of a UIPanelManager,
+// with its Id, dock style, group and auto-hide state.
+using System;
+using System.Windows.Forms;
+
+namespace Janus.Windows.UI.Dock
+{
+
+    public class UIPanelBase : Panel
+    {
+        private UIPanelGroup parentGroup;
+        private bool autoHide;
+        private PanelDockStyle dockStyle = PanelDockStyle.Left;
+
+        public Guid Id { get; set; } = Guid.NewGuid();
+
+        public UIPanelManager PanelManager { get; internal set; }
+
+        public Control ContainerCaptionControl { get; set; }
+
+        public PanelDockStyle DockStyle
+        {
+            get { return dockStyle; }
+            set
+            {
+                dockStyle = value;
+                switch (value)
+                {
+                    case PanelDockStyle.Left: Dock = System.Windows.Forms.DockStyle.Left; break;
+                    case PanelDockStyle.Right: Dock = System.Windows.Forms.DockStyle.Right; break;
+                    case PanelDockStyle.Top: Dock = System.Windows.Forms.DockStyle.Top; break;
+                    case PanelDockStyle.Bottom: Dock = System.Windows.Forms.DockStyle.Bottom; break;
+                    case PanelDockStyle.Fill: Dock = System.Windows.Forms.DockStyle.Fill; break;
+                    default: Dock = System.Windows.Forms.DockStyle.None; break;
+                }
+            }
+        }
+
+        /// <summary>The group the panel sits in; setting it moves the panel into that group's Panels.</summary>
+        public UIPanelGroup ParentGroup
+        {
+            get { return parentGroup; }
+            set
+            {
+                if (parentGroup == value)
+                    return;
+                if (parentGroup != null)
+                    parentGroup.Panels.Remove(this);
+                parentGroup = value;
+                if (value != null && !value.Panels.Contains(this))
+                    value.Panels.Add(this);
+            }
+        }
+
+        /// <summary>Changing it tells the manager before (it may cancel) and after.</summary>
+        public bool AutoHide
+        {
+            get { return autoHide; }
+            set
+            {
+                if (autoHide == value)
+                    return;
+                if (PanelManager != null && !PanelManager.RaiseAutoHideChanging(this))
+                    return;
+                autoHide = value;
+                if (PanelManager != null)
+                    PanelManager.RaiseAutoHideChanged(this);
+            }
+        }
+    }
+}

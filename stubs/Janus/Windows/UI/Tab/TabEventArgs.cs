@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.UI.Tab.TabEventArgs (outside code that can't be had): the event data that the project's declarations name.
+namespace Janus.Windows.UI.Tab
+{
+    public class TabEventArgs : System.EventArgs
+    {
+    }
+}
