@@ -52,7 +52,7 @@ Partial Public Class Opportunities
     '''   <param name="cOpportunity"></param>
     ''' <returns>Group Object</returns>
     ''' <remarks></remarks>
-    Public Shared Function GetOpportunityGroupsFirstOnly(ByVal HostFramework As ActFramework, ByVal cOpportunity As Opportunity) As Group
+    Public Shared Function GetOpportunityGroupsFirstOnly(ByVal HostFramework As ActFramework, ByVal cOpportunity As Opportunity) As Act.Framework.Groups.Group
         Try
 
             ' Always shows this message and returns Nothing, so callers must handle a Nothing

@@ -543,8 +543,6 @@ Partial Public Class frmGridExDesigner
 
 
 #Region "Properties - Serialize and deserialise"
-    Private _IncludeWebServices As Boolean = False
-    Private _IncludeCustomFields As Boolean = False
 
     Private _EntityName As String = String.Empty
     Public Property AssemblyInfo As New AssemblyInfo

@@ -22,11 +22,6 @@ Private HostFramework As ActFramework
 ''' </summary>
 Private HostDatabasesType As Object
 
-''' <summary>
-''' A public field rather than a property, so any caller can replace it without the form being
-''' notified.
-''' </summary>
-Public AssemblyInfo As AssemblyInfo
 #End Region
 
 #Region " Windows Form Designer generated code "

@@ -25,7 +25,7 @@ Public Class CompilerDynamicVB
 
     Private obj As Object
     Private StringValue As String = String.Empty
-    Private VBEvalProvider As New cVBEvalProvider
+    Private VBEvalProvider As cVBEvalProvider
 
     ''' <summary>
     ''' This is the only constructor that fills the entity fields used by the namespace/class/method
@@ -68,7 +68,7 @@ Public Class CompilerDynamicVB
     Public Function CompileAndRunCode(ByVal CodeToExecute As String, ByVal cForm As System.Windows.Forms.Form) As Object
         Return CompileAndRunCode("VB", CodeToExecute, cForm)
     End Function
-    Public Function CompileAndRunCode(ByVal Language As String, ByVal CodeToExecute As String, ByVal cForm As System.Windows.Forms.Form, ByVal CustomSubEntity As Object) As System.CodeDom.Compiler.CompilerParameters
+    Public Function CompileAndRunCode(ByVal Language As String, ByVal CodeToExecute As String, ByVal cForm As System.Windows.Forms.Form, ByVal CustomSubEntity As Object) As Object
         ' The comparison is case-sensitive, so "vb" or any other value takes the Else branch and
         ' throws.
         If Language = "VB" Then
@@ -77,7 +77,7 @@ Public Class CompilerDynamicVB
             VBEvalProvider = New cVBEvalProvider(HostApplication, HostFramework)
             Dim oResults As Object = Nothing
             Try
-                oResults = VBEvalProvider.Eval(CodeToExecute, True, True, cForm, CustomSubEntity)
+                oResults = VBEvalProvider.Eval(CodeToExecute, cForm, CustomSubEntity, False)
             Catch ex As Exception
                 CompilerErrors = VBEvalProvider.CompilerErrors
                 Throw ex
@@ -88,7 +88,7 @@ Public Class CompilerDynamicVB
                 CompilerErrors = VBEvalProvider.CompilerErrors
                 Throw New System.Exception(CompilerErrors.Count.ToString & " compiler error(s). Please read the HostCompiler.CompilerErrors property. ")
             End If
-            Return CType(oResults, System.CodeDom.Compiler.CompilerParameters)
+            Return oResults
         Else
             Throw New System.Exception("ERROR: C# is not support yet.")
         End If
@@ -98,7 +98,7 @@ Public Class CompilerDynamicVB
             VBEvalProvider = New cVBEvalProvider(HostApplication, HostFramework)
             Dim oResults As Object = Nothing
             Try
-                oResults = VBEvalProvider.Eval(CodeToExecute, True, True, cForm)
+                oResults = VBEvalProvider.Eval(CodeToExecute, cForm, Nothing, False)
             Catch ex As Exception
                 CompilerErrors = VBEvalProvider.CompilerErrors
                 Throw ex
@@ -132,7 +132,7 @@ Public Class CompilerDynamicVB
                 Try
 
                     'Compile the code
-                    CompilerResults = VBCodeDomProvider.CompileAssemblyFromSource(cVBEvalProvider.GallanexParameters(Me.HostApplication, Me.HostFramework, cForm), New String() {csCodeToExecuteRaw.ToString})
+                    CompilerResults = VBCodeDomProvider.CompileAssemblyFromSource(cVBEvalProvider.GallanexParameters(Me.HostApplication, Me.HostFramework, cForm, Me.SubEntity), New String() {csCodeToExecuteRaw.ToString})
 
                     ' The message carries only the first error's text. The full collection is kept
                     ' in CompilerErrors.
@@ -194,14 +194,14 @@ Public Class CompilerDynamicVB
     Public Function Run(ByVal VBCodeToExecute As String, ByVal asFunction As Boolean, ByVal cForm As System.Windows.Forms.Form) As Object
         Try
             ' StringValue is empty unless the String constructor supplied one.
-            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework, StringValue)
+            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework)
             If asFunction Then
                 ' The check is case-insensitive and scans the whole text, so "return " anywhere,
                 ' even inside a string literal, stops the prefix. For example "1 + 2" becomes
                 ' "Return 1 + 2", while "Return x" is left as it is.
                 If Not VBCodeToExecute.ToUpper.Contains("RETURN ") Then VBCodeToExecute = "Return " & VBCodeToExecute
             End If
-            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, True, asFunction, cForm)
+            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, cForm, StringValue, False)
             ' The Run overloads report only the first error's text and do not copy the errors into
             ' CompilerErrors.
             If oVBEvalProvider.CompilerErrors.Count <> 0 Then
@@ -214,11 +214,11 @@ Public Class CompilerDynamicVB
     End Function
     Public Function Run(ByVal VBCodeToExecute As String, ByVal asFunction As Boolean, ByVal obj As Object, ByVal cForm As System.Windows.Forms.Form) As Object
         Try
-            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework, obj)
+            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework)
             If asFunction Then
                 If Not VBCodeToExecute.ToUpper.Contains("RETURN ") Then VBCodeToExecute = "Return " & VBCodeToExecute
             End If
-            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, asFunction, obj, cForm)
+            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, cForm, obj, False)
             If oVBEvalProvider.CompilerErrors.Count <> 0 Then
                 Throw New System.Exception("ERROR: " + oVBEvalProvider.CompilerErrors(0).ErrorText)
             End If
@@ -229,13 +229,13 @@ Public Class CompilerDynamicVB
     End Function
     Public Function Run(ByVal VBCodeToExecute As String, ByVal asFunction As Boolean, ByVal obj1 As Object, ByVal obj2 As Object) As Object
         Try
-            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework, obj1, obj2)
+            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework)
             If asFunction Then
                 If Not VBCodeToExecute.ToUpper.Contains("RETURN ") Then VBCodeToExecute = "Return " & VBCodeToExecute
             End If
             ' obj2 must be a Form or Nothing. Any other type makes CType throw
             ' InvalidCastException.
-            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, asFunction, obj1, CType(obj2, System.Windows.Forms.Form))
+            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, CType(obj2, System.Windows.Forms.Form), obj1, False)
             If oVBEvalProvider.CompilerErrors.Count <> 0 Then
                 Throw New System.Exception("ERROR: " + oVBEvalProvider.CompilerErrors(0).ErrorText)
             End If
@@ -246,12 +246,12 @@ Public Class CompilerDynamicVB
     End Function
     Public Function Run(ByVal VBCodeToExecute As String, ByVal asFunction As Boolean, ByVal lUseSubEntityForm As Boolean, ByVal cForm As System.Windows.Forms.Form) As Object
         Try
-            ' CObj makes the form bind to the provider constructor that takes an Object.
-            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework, CObj(Me.SubEntityForm))
+            ' With lUseSubEntityForm the script gets the constructor's SubEntityForm in place of cForm.
+            Dim oVBEvalProvider As New cVBEvalProvider(Me.HostApplication, Me.HostFramework)
             If asFunction Then
                 If Not VBCodeToExecute.ToUpper.Contains("RETURN ") Then VBCodeToExecute = "Return " & VBCodeToExecute
             End If
-            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, True, asFunction, lUseSubEntityForm, cForm)
+            Dim oReturnValue As Object = oVBEvalProvider.Eval(VBCodeToExecute, IIf(lUseSubEntityForm, Me.SubEntityForm, cForm), Me.SubEntity, False)
             If oVBEvalProvider.CompilerErrors.Count <> 0 Then
                 Throw New System.Exception("ERROR: " + oVBEvalProvider.CompilerErrors(0).ErrorText)
             End If

@@ -16,13 +16,13 @@ Public Class frmSelectColumns
 
     Private mAvailableFields As ArrayList
     Private mVisibleFields As ArrayList
-    Private mGrid As GridEX
+    Private mGrid As Janus.Windows.GridEX.GridEX
 
-    Public Property Grid() As GridEX
+    Public Property Grid() As Janus.Windows.GridEX.GridEX
         Get
             Return mGrid
         End Get
-        Set(ByVal value As GridEX)
+        Set(ByVal value As Janus.Windows.GridEX.GridEX)
             mGrid = value
         End Set
     End Property
@@ -32,7 +32,7 @@ Public Class frmSelectColumns
     ''' Auto-fit and frozen-column changes reach the grid as soon as they are made, while visibility
     ''' and order are applied only in the OK handler.
     ''' </summary>
-    Function ShowDialog(ByVal grid As GridEX) As DialogResult
+    Function ShowDialog(ByVal grid As Janus.Windows.GridEX.GridEX) As DialogResult
         mGrid = grid
         Me.lbAvail.DisplayMember = "Caption"
         Me.lbVisible.DisplayMember = "Caption"

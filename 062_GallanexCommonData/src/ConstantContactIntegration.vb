@@ -352,9 +352,6 @@ End Class
 
 Public NotInheritable Class ConstantContactApiClient
 
-    Private Const ApiBase As String =
-        "https://api.cc.email/v3"
-
     Private ReadOnly _settings As ConstantContactSettings
     Private ReadOnly _settingsStore As ConstantContactSettingsStore
 
@@ -387,7 +384,7 @@ Public NotInheritable Class ConstantContactApiClient
 
         ' Requests only active lists, with membership counts included.
         Dim url As String =
-            ApiBase & "/contact_lists?include_count=true&status=active&include_membership_count=all"
+            _settings.ApiBase & "/contact_lists?include_count=true&status=active&include_membership_count=all"
 
         Dim responseJson As String =
             SendJsonRequest(
@@ -496,7 +493,7 @@ Public NotInheritable Class ConstantContactApiClient
         Dim responseJson As String =
             SendJsonRequest(
                 "POST",
-                ApiBase & "/contacts/sign_up_form",
+                _settings.ApiBase & "/contacts/sign_up_form",
                 jsonBody,
                 accessToken
             )

@@ -10,9 +10,6 @@ Imports Newtonsoft.Json.Linq
 ''' </summary>
 Public NotInheritable Class ConstantContactOAuthClient
 
-    Private Const AuthorizeEndpoint As String = "https://authz.constantcontact.com/oauth2/default/v1/authorize"
-    Private Const TokenEndpoint As String = "https://authz.constantcontact.com/oauth2/default/v1/token"
-
     Private ReadOnly _settings As ConstantContactSettings
 
     Public Sub New(settings As ConstantContactSettings)
@@ -44,7 +41,7 @@ Public NotInheritable Class ConstantContactOAuthClient
         Dim state As String = Guid.NewGuid().ToString("N")
 
         Dim authUrl As String =
-            AuthorizeEndpoint &
+            _settings.AuthorizeEndpoint &
             "?client_id=" & Uri.EscapeDataString(_settings.ClientId) &
             "&redirect_uri=" & Uri.EscapeDataString(redirectUri) &
             "&response_type=code" &
@@ -75,7 +72,7 @@ Public NotInheritable Class ConstantContactOAuthClient
             {"grant_type", "refresh_token"}
         }
 
-        Dim result As String = PostFormUrlEncoded(TokenEndpoint, values)
+        Dim result As String = PostFormUrlEncoded(_settings.TokenEndpoint, values)
 
         Return OAuthTokenResponse.FromJson(result)
 
@@ -98,7 +95,7 @@ Public NotInheritable Class ConstantContactOAuthClient
             {"grant_type", "authorization_code"}
         }
 
-        Dim result As String = PostFormUrlEncoded(TokenEndpoint, values)
+        Dim result As String = PostFormUrlEncoded(_settings.TokenEndpoint, values)
 
         Return OAuthTokenResponse.FromJson(result)
 

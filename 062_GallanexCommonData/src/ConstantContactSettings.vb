@@ -5,6 +5,13 @@ Public Class ConstantContactSettings
 
     Public Property ClientId As String
 
+    ' The service's addresses; a run on this machine points them at its local stand-in.
+    Public Property ApiBase As String = "https://api.cc.email/v3"
+
+    Public Property AuthorizeEndpoint As String = "https://authz.constantcontact.com/oauth2/default/v1/authorize"
+
+    Public Property TokenEndpoint As String = "https://authz.constantcontact.com/oauth2/default/v1/token"
+
     Public Property RedirectUri As String =
         "http://127.0.0.1:61873/"
 

@@ -360,6 +360,7 @@ Public Class GallanexEnumorators
 
 
 #End Region
+    Public Const SlashFolderSeprator As String = "\"
 
     ''' <summary>
     ''' The fragment has a backslash at both ends, so it goes after a root that lacks a trailing

@@ -426,7 +426,7 @@ Public NotInheritable Class LogError
     Private Shared Function CurrentWindowsIdentity() As String
 
         Try
-            Return Security.Principal.WindowsIdentity.GetCurrent.Name
+            Return System.Security.Principal.WindowsIdentity.GetCurrent.Name
         Catch ex As Exception
             Return ""
         End Try

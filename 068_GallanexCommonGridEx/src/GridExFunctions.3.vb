@@ -10,7 +10,7 @@ Partial Public Class GridExFunctions
 #Region "GridEx Styles"
 
   'Default Style
-  Public Shared Sub GridExSetDefaultStyleAOS(ByVal mGridEx As GridEX)
+  Public Shared Sub GridExSetDefaultStyleAOS(ByVal mGridEx As Janus.Windows.GridEX.GridEX)
     ' Every exception is swallowed, so a failure partway through leaves the settings already
     ' applied in place and reports nothing.
     Try
@@ -91,7 +91,7 @@ Partial Public Class GridExFunctions
     Catch ex As Exception
     End Try
   End Sub
-  Public Shared Sub GridExSetDefaultStyle(ByVal mGridEx As GridEX)
+  Public Shared Sub GridExSetDefaultStyle(ByVal mGridEx As Janus.Windows.GridEX.GridEX)
     Try
       'ScrollBars
       mGridEx.ScrollBars = ScrollBars.Auto
@@ -175,7 +175,7 @@ Partial Public Class GridExFunctions
     Catch ex As Exception
     End Try
   End Sub
-  Public Shared Sub GridExSetDefaultStyleFilters(ByVal mGridEx As GridEX)
+  Public Shared Sub GridExSetDefaultStyleFilters(ByVal mGridEx As Janus.Windows.GridEX.GridEX)
     Try
       'ScrollBars
       mGridEx.ScrollBars = ScrollBars.Auto
@@ -261,7 +261,7 @@ Partial Public Class GridExFunctions
 #Region "Layouts"
 
   Public Shared Sub GridExSaveLayouts(ByVal LayoutName As String,
-                                      ByVal mGridEx As GridEX,
+                                      ByVal mGridEx As Janus.Windows.GridEX.GridEX,
                                       ByVal ApplicationMode As GallanexEnumorators.ApplicationMode)
     Try
       ' In portable mode no layout file is written or deleted, and any existing file is left as it
@@ -302,7 +302,7 @@ Partial Public Class GridExFunctions
     ByVal HostApplication As Act.UI.ActApplication,
     ByVal HostFramework As ActFramework,
     ByVal sACTDatabasesTypes As Gallanex.Common.Classes.ACTData.ACTTableName,
-    ByVal GridEx As GridEX,
+    ByVal GridEx As Janus.Windows.GridEX.GridEX,
     ByVal sEntityName As String)
     Try
       'Create a new Column
@@ -337,7 +337,7 @@ Partial Public Class GridExFunctions
     ByVal sACTDatabasesTypes As Gallanex.Common.Classes.ACTData.ACTTableName,
     ByVal sEntityName As String,
     ByVal columnToDup As GridEXColumn,
-    ByVal GridEx As GridEX)
+    ByVal GridEx As Janus.Windows.GridEX.GridEX)
     Try
       'Create a new Column based on the column that we want to duplicate
       'Copy all the properties
@@ -464,8 +464,8 @@ Partial Public Class GridExFunctions
   ''' <param name="Caption">Caption name to display</param>
   ''' <param name="isVisible">Visible for Auto Load</param>
   ''' <remarks>Create a new Column</remarks>
-  Public Overloads Shared Function GridExColumnCreate(
-    ByVal GridEx As GridEX,
+  Public Shared Function GridExColumnCreate(
+    ByVal GridEx As Janus.Windows.GridEX.GridEX,
     ByVal ACTFieldType As FieldDataType,
     ByVal Entityname As String,
     ByVal DataMember As String,

@@ -252,7 +252,7 @@ Partial Public Class GridExFunctions
             Hex(c.G).ToString.PadLeft(2, "0") & _
             Hex(c.B).ToString.PadLeft(2, "0")
     End Function
-    Public Overloads Shared Function GetColumnSetHeaderStyle(ByRef cs As GridEXColumnSet, _
+    Public Shared Function GetColumnSetHeaderStyle(ByRef cs As GridEXColumnSet, _
                                                              Optional ByVal FirstColumnSet As Boolean = False) As TableCell
         Dim cell As TableCell = New TableCell(cs.Caption)
         Dim fs As GridEXFormatStyle = ExtractStyle(cs.Table.GridEX, cell, False, _
@@ -279,7 +279,7 @@ Partial Public Class GridExFunctions
         cell.Height = IIf(cs.Table.RowHeight = -1, 15, cs.Table.RowHeight) * cs.Table.HeaderLines
         Return cell
     End Function
-    Public Overloads Shared Function GetHeaderStyle(ByRef col As GridEXColumn, Optional ByVal FirstColumn As Boolean = False) As TableCell
+    Public Shared Function GetHeaderStyle(ByRef col As GridEXColumn, Optional ByVal FirstColumn As Boolean = False) As TableCell
         Dim cell As TableCell = New TableCell(col.Caption)
         Dim fs As GridEXFormatStyle = ExtractStyle(col.GridEX, cell, False, _
                         col.GridEX.HeaderFormatStyle, _
@@ -304,7 +304,7 @@ Partial Public Class GridExFunctions
         cell.Height = IIf(col.Table.RowHeight = -1, 15, col.Table.RowHeight) * col.Table.HeaderLines
         Return cell
     End Function
-    Public Overloads Shared Function GetRecordStyle(ByRef cell As GridEXCell) As TableCell
+    Public Shared Function GetRecordStyle(ByRef cell As GridEXCell) As TableCell
         ' The raw Value is used, not the formatted Text. A null value becomes a non-breaking space
         ' so the cell still renders.
         Dim tc As TableCell = New TableCell(NVL(cell.Value, "&nbsp;"), cell)
@@ -341,7 +341,7 @@ Partial Public Class GridExFunctions
         End If
         Return tc
     End Function
-    Public Overloads Shared Function GetPreviewRowStyle(ByRef row As GridEXRow, Optional ByVal VisibleColumnCount As Integer = 1) As TableCell
+    Public Shared Function GetPreviewRowStyle(ByRef row As GridEXRow, Optional ByVal VisibleColumnCount As Integer = 1) As TableCell
         Dim tc As TableCell = New TableCell(NVL(row.PreviewRowText, "&nbsp;"))
         Dim re As GridEXFormatStyle = ExtractStyle(row.GridEX, tc, True, GetConditionFormatStyle(row.Cells.Item(0), True), _
                                                    row.GridEX.PreviewRowFormatStyle, row.Table.PreviewRowFormatStyle)
@@ -354,7 +354,7 @@ Partial Public Class GridExFunctions
         tc.NoWrap = False
         Return tc
     End Function
-    Public Overloads Shared Function GetGroupStyle(ByRef grp As GridEXGroup, ByVal InnerText As String, Optional ByVal BorderBottom As Boolean = False, Optional ByVal BorderRight As Boolean = False, Optional ColSpan As Integer = 1) As TableCell
+    Public Shared Function GetGroupStyle(ByRef grp As GridEXGroup, ByVal InnerText As String, Optional ByVal BorderBottom As Boolean = False, Optional ByVal BorderRight As Boolean = False, Optional ColSpan As Integer = 1) As TableCell
         Dim tc As TableCell = New TableCell(InnerText)
         Dim fs As GridEXFormatStyle = ExtractStyle(grp.Table.GridEX, tc, False, grp.Table.GridEX.GroupRowFormatStyle, _
                         grp.Table.GroupRowFormatStyle, _
@@ -375,7 +375,7 @@ Partial Public Class GridExFunctions
         Return tc
 
     End Function
-    Public Overloads Shared Function GetGroupTotalStyle(ByRef cell As GridEXCell, Optional ByVal NoData As Boolean = False, Optional ByVal BorderBottom As Boolean = False) As TableCell
+    Public Shared Function GetGroupTotalStyle(ByRef cell As GridEXCell, Optional ByVal NoData As Boolean = False, Optional ByVal BorderBottom As Boolean = False) As TableCell
         ' NoData writes a styled blank cell where no total value belongs.
         Dim tc As TableCell = New TableCell(IIf(NoData, "&nbsp;", cell.Text))
         Dim fs As GridEXFormatStyle = ExtractStyle(cell.Row.GridEX, tc, False, _
@@ -409,7 +409,7 @@ Partial Public Class GridExFunctions
         End If
         Return tc
     End Function
-    Public Overloads Shared Function GetTotalStyle(ByRef cell As GridEXCell, Optional ByVal FirstColumn As Boolean = False) As TableCell
+    Public Shared Function GetTotalStyle(ByRef cell As GridEXCell, Optional ByVal FirstColumn As Boolean = False) As TableCell
         Dim tc As TableCell = New TableCell(NVL(cell.Text, "&nbsp;"))
         Dim fs As GridEXFormatStyle = ExtractStyle(cell.Row.GridEX, tc, True, _
                         cell.Row.GridEX.TotalRowFormatStyle, _

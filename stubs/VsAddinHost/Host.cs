@@ -17,7 +17,7 @@ namespace VsAddinHost
         {
             using (RegistryKey key = Registry.CurrentUser.CreateSubKey(@"Software\Microsoft\VisualStudio\10.0"))
                 key.SetValue("VisualStudioProjectsLocation", projectsFolder);
-            string here = Path.GetDirectoryName(typeof(Host).Assembly.Location);
+            string here = Path.GetDirectoryName(new Uri(typeof(Host).Assembly.CodeBase).LocalPath);
             Dte = new HostDte(Path.Combine(here, "ProjectTemplates"));
             AddIn = new HostAddIn(addInClass);
             AddInObject = Assembly.LoadFrom(Path.Combine(here, addInAssembly + ".dll")).CreateInstance(addInClass);

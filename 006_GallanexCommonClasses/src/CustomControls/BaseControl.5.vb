@@ -478,8 +478,87 @@ Partial Public Class BaseControl
     ''' <summary>
     ''' Delegates to GetValue.
     ''' </summary>
-    Public Sub UpdateValue() Implements IHostControlBoundComponent.UpdateValue
+    Public Sub UpdateValue()
         GetValue()
+    End Sub
+
+    ''' <summary>
+    ''' The control that shows the bound field in the host's layout.
+    ''' </summary>
+    Public Property HostControl() As Control Implements IHostControlBoundComponent.HostControl
+
+    ''' <summary>
+    ''' A change typed in the text editors is passed on as TxtChanged and EditValueChanged, so that
+    ''' forms recalculate what depends on the field.
+    ''' </summary>
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox1.TextChanged, TextEdit1.TextChanged
+        RaiseEvent TxtChanged(Me, e)
+        RaiseEvent EditValueChanged(Me, e)
+    End Sub
+
+    ''' <summary>
+    ''' A date is taken when the date editor is left.
+    ''' </summary>
+    Private Sub DateEdit1_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles DateEdit1.LostFocus
+        RaiseEvent EditValueChanged(Me, e)
+    End Sub
+
+    Private Sub BaseControl_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.TextChanged
+        RaiseEvent ValChanged(Me, e)
+    End Sub
+
+    ''' <summary>
+    ''' The "..." button picks a file or a folder for the picker text box types.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+        Select Case _textBoxType
+            Case TextBoxType.FilePicker
+                Using dlg As New OpenFileDialog()
+                    If dlg.ShowDialog(Me) = DialogResult.OK Then Me.Text = dlg.FileName
+                End Using
+            Case TextBoxType.FolderPicker
+                Using dlg As New FolderBrowserDialog()
+                    If dlg.ShowDialog(Me) = DialogResult.OK Then Me.Text = dlg.SelectedPath
+                End Using
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Draws the border that ImpactBorderStyle names. The rounded path is kept until the size or
+    ''' the corner diameter changes.
+    ''' </summary>
+    Private Sub BaseControl_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
+        Dim rc As Rectangle = Me.ClientRectangle
+        rc.Width -= 1
+        rc.Height -= 1
+        Using borderPen As New Pen(If(isFocused, ProfessionalColors.ButtonPressedBorder, BorderColor), Math.Max(1, BorderSize))
+            Select Case Me.ImpactBorderStyle
+                Case ImpactBorderStyle.Underline
+                    e.Graphics.DrawLine(borderPen, 0, rc.Bottom, rc.Right, rc.Bottom)
+                Case ImpactBorderStyle.Classic
+                    borderPen.Color = Color.Gray
+                    e.Graphics.DrawRectangle(borderPen, rc)
+                Case ImpactBorderStyle.Rounded
+                    If _roundedPath Is Nothing OrElse _roundedPathRect <> rc OrElse _roundedPathRadius <> CornerDiameter Then
+                        If _roundedPath IsNot Nothing Then _roundedPath.Dispose()
+                        _roundedPath = New Drawing2D.GraphicsPath()
+                        Dim d As Integer = Math.Max(1, Math.Min(CornerDiameter * 2, Math.Min(rc.Width, rc.Height)))
+                        _roundedPath.AddArc(rc.X, rc.Y, d, d, 180, 90)
+                        _roundedPath.AddArc(rc.Right - d, rc.Y, d, d, 270, 90)
+                        _roundedPath.AddArc(rc.Right - d, rc.Bottom - d, d, d, 0, 90)
+                        _roundedPath.AddArc(rc.X, rc.Bottom - d, d, d, 90, 90)
+                        _roundedPath.CloseFigure()
+                        _roundedPathRect = rc
+                        _roundedPathRadius = CornerDiameter
+                    End If
+                    e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+                    e.Graphics.DrawPath(borderPen, _roundedPath)
+                Case ImpactBorderStyle.NoBorder, ImpactBorderStyle.Indicator
+                    If isFocused AndAlso Me.ImpactBorderStyle = ImpactBorderStyle.NoBorder Then e.Graphics.DrawRectangle(borderPen, rc)
+                Case Else
+                    e.Graphics.DrawRectangle(borderPen, rc)
+            End Select
+        End Using
     End Sub
 
 

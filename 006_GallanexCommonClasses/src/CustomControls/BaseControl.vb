@@ -269,7 +269,6 @@ Partial Public Class BaseControl
     Friend WithEvents PanelRightControls As System.Windows.Forms.Panel
     Friend WithEvents LabelFieldName As System.Windows.Forms.Label
 
-    Friend WithEvents pnlCheck As System.Windows.Forms.Panel
 
     Private _customPickList As System.Data.DataTable
     Private _PickListExcelFile As String

@@ -466,7 +466,7 @@ Namespace CustomControls
         End Sub
 
         ' Validate and save all pending changes on grids bound to entities
-        Public Sub MyBase_Validating()
+        Public Sub MyBase_Validating() Handles Me.Validating
 
             ' Errors from saving layouts are dropped, so validation never fails because of them.
             Try

@@ -3,5 +3,7 @@ namespace Act.Framework
 {
     public interface IFilterCriteria
     {
+        /// <summary>The criteria as a clause of a query.</summary>
+        string GetClause();
     }
 }

@@ -4,6 +4,7 @@ namespace DevComponents.DotNetBar
     public class WizardPage : System.Windows.Forms.Panel
     {
         public event System.EventHandler<System.ComponentModel.CancelEventArgs> NextButtonClick;
+        public event System.EventHandler AfterPageDisplayed;
 
     }
 }

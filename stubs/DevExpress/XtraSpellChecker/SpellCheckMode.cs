@@ -1,7 +1,9 @@
-// Stands in for DevExpress.XtraSpellChecker.SpellCheckMode (outside code that can't be had): the type that the project's declarations name.
+// Stands in for DevExpress.XtraSpellChecker.SpellCheckMode (outside code that can't be had): when a spell checker checks a control's text.
 namespace DevExpress.XtraSpellChecker
 {
-    public class SpellCheckMode
+    public enum SpellCheckMode
     {
+        AsYouType,
+        OnDemand
     }
 }

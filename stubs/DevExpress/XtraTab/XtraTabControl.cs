@@ -3,5 +3,7 @@ namespace DevExpress.XtraTab
 {
     public class XtraTabControl : System.Windows.Forms.TabControl
     {
+        public event System.EventHandler<DevExpress.XtraTab.TabPageChangingEventArgs> SelectedPageChanging;
+
     }
 }

@@ -8,6 +8,12 @@ namespace Act.Framework.MutableEntities
 
         internal MutableEntity(Record record) { Record = record; }
 
+        /// <summary>The record's ID (Guid.Empty until it is first written).</summary>
+        public System.Guid ID { get { return Record.ID; } }
+
+        /// <summary>Field values by name: Fields(name, isRealName).</summary>
+        public EntityFields Fields { get { return new EntityFields(Record); } }
+
         /// <summary>Writes the changed fields to the database (the data file).</summary>
         public void Update() { Record.Update(); }
 

@@ -3,5 +3,7 @@ namespace Act.Shared.ComponentModel
 {
     public interface IHostControlBoundComponent
     {
+        /// <summary>The control that shows the bound field.</summary>
+        System.Windows.Forms.Control HostControl { get; set; }
     }
 }

@@ -1,7 +1,7 @@
 // Stands in for Act.Shared.ComponentModel.LayoutToolboxItemFriendlyName (outside code that can't be had): the type that the project's declarations name.
 namespace Act.Shared.ComponentModel
 {
-    public class LayoutToolboxItemFriendlyName
+    public class LayoutToolboxItemFriendlyName : System.Attribute
     {
     }
 }

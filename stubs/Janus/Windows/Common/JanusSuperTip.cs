@@ -3,5 +3,7 @@ namespace Janus.Windows.Common
 {
     public class JanusSuperTip : System.ComponentModel.Component
     {
+        public event System.EventHandler<Janus.Windows.Common.ToolTipPopUpEventArgs> ToolTipPopUp;
+
     }
 }

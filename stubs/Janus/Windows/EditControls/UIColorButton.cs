@@ -3,5 +3,8 @@ namespace Janus.Windows.EditControls
 {
     public class UIColorButton : System.Windows.Forms.Button
     {
+        public event System.EventHandler SelectedColorChanged;
+        public event System.EventHandler MoreColorsButtonClick;
+
     }
 }

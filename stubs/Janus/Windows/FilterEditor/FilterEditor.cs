@@ -6,6 +6,9 @@ namespace Janus.Windows.FilterEditor
 {
     public class FilterEditor : UserControl
     {
+        public event System.EventHandler FilterConditionChanged;
+        public event System.EventHandler<Janus.Windows.FilterEditor.FetchFieldValuesEventArgs> FetchFieldValues;
+
         private string builtInTextsData = "";
 
         public string BuiltInTextsData

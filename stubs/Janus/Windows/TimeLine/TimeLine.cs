@@ -8,6 +8,11 @@ namespace Janus.Windows.TimeLine
 {
     public class TimeLine : Control
     {
+        public event System.EventHandler<Janus.Windows.TimeLine.ItemChangeEventArgs> ItemChanged;
+        public event System.EventHandler<Janus.Windows.TimeLine.ItemChangeCancelEventArgs> ItemChanging;
+        public event System.EventHandler<Janus.Windows.TimeLine.DroppingItemEventArgs> DroppingItem;
+        public event System.EventHandler LastDateChanged;
+
         private readonly List<string> fields = new List<string>();
         private string layoutData = "";
 

@@ -3,6 +3,8 @@ namespace Janus.Windows.UI.Dock
 {
     public class UIPanelManager : System.ComponentModel.Component
     {
+        public event System.EventHandler<Janus.Windows.UI.Dock.PanelActionEventArgs> PanelDockStateChanged;
+
         private readonly UIPanelCollection panels;
 
         public UIPanelManager()

@@ -1,0 +1,32 @@
+// Stands in for Act.Framework.ComponentModel.Core.Dashboard.BaseComponent (outside code that can't be had):
+// the base control of a dashboard component, with header and footer text, a filter button and the
+// host's framework component it shows.
+namespace Act.Framework.ComponentModel.Core.Dashboard
+{
+    public class BaseComponent : System.Windows.Forms.UserControl
+    {
+        private ActFrameworkDashboardComponent frameworkDashboardComponent;
+
+        public string Header { get; set; }
+        public string Footer { get; set; }
+        public bool ShowFooter { get; set; }
+        public bool ShowFilterButton { get; set; }
+
+        public event System.EventHandler<FilterEventArgs> FilterClick;
+
+        public ActFrameworkDashboardComponent FrameworkDashboardComponent
+        {
+            get { return frameworkDashboardComponent; }
+            set
+            {
+                OnFrameworkDashboardComponentChanging(frameworkDashboardComponent, value);
+                frameworkDashboardComponent = value;
+                OnFrameworkDashboardComponentChanged(value);
+            }
+        }
+
+        protected virtual void OnFrameworkDashboardComponentChanging(ActFrameworkDashboardComponent oldFrameworkDashboardComponent, ActFrameworkDashboardComponent newFrameworkDashboardComponent) { }
+        protected virtual void OnFrameworkDashboardComponentChanged(ActFrameworkDashboardComponent frameworkDashboardComponent) { }
+        protected virtual void OnFilterClick(FilterEventArgs e) { FilterClick?.Invoke(this, e); }
+    }
+}

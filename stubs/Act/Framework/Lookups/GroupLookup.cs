@@ -1,0 +1,7 @@
+// Stands in for Act.Framework.Lookups.GroupLookup (outside code that can't be had): the type that the project's declarations name.
+namespace Act.Framework.Lookups
+{
+    public class GroupLookup
+    {
+    }
+}

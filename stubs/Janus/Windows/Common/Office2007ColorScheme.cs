@@ -1,0 +1,11 @@
+// Stands in for Janus.Windows.Common.Office2007ColorScheme: the Office colour schemes of the common library.
+namespace Janus.Windows.Common
+{
+    public enum Office2007ColorScheme
+    {
+        Default,
+        Black,
+        Silver,
+        Blue
+    }
+}

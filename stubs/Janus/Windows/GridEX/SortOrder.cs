@@ -1,0 +1,9 @@
+// Stands in for Janus.Windows.GridEX.SortOrder (outside code that can't be had): the enumeration that the project's declarations name.
+namespace Janus.Windows.GridEX
+{
+    public enum SortOrder
+    {
+        Ascending,
+        Descending
+    }
+}

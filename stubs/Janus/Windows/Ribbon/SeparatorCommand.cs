@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.Ribbon.SeparatorCommand: a separator line between commands.
+namespace Janus.Windows.Ribbon
+{
+    public class SeparatorCommand : CommandBase
+    {
+    }
+}

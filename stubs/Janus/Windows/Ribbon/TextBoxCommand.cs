@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.Ribbon.TextBoxCommand (outside code that can't be had): the type that the project's declarations name.
+namespace Janus.Windows.Ribbon
+{
+    public class TextBoxCommand : CommandBase
+    {
+    }
+}

@@ -1,0 +1,12 @@
+// Stands in for Janus.Windows.Schedule.ScheduleView (outside code that can't be had): the view a
+// schedule shows.
+namespace Janus.Windows.Schedule
+{
+    public enum ScheduleView
+    {
+        Day,
+        WorkWeek,
+        Week,
+        Month
+    }
+}

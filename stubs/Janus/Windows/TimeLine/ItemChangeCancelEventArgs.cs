@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.TimeLine.ItemChangeCancelEventArgs (outside code that can't be had): the event data that the project's declarations name.
+namespace Janus.Windows.TimeLine
+{
+    public class ItemChangeCancelEventArgs : System.EventArgs
+    {
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for Janus.Windows.TimeLine.TimeLineGroup (outside code that can't be had): the type that the project's declarations name.
+namespace Janus.Windows.TimeLine
+{
+    public class TimeLineGroup
+    {
+    }
+}

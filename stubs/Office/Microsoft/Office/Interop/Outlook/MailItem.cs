@@ -1,0 +1,23 @@
+// Stands in for Microsoft.Office.Interop.Outlook.MailItem: a draft message; Display shows it in a plain window.
+using System.Windows.Forms;
+
+namespace Microsoft.Office.Interop.Outlook
+{
+    public class MailItem
+    {
+        public string To { get; set; }
+        public string CC { get; set; }
+        public string Subject { get; set; }
+        public string Body { get; set; }
+        public OlBodyFormat BodyFormat { get; set; }
+
+        public void Display()
+        {
+            var form = new Form { Text = Subject, Width = 600, Height = 400 };
+            var text = new TextBox { Multiline = true, ReadOnly = true, Dock = DockStyle.Fill, ScrollBars = ScrollBars.Both };
+            text.Text = "To: " + To + "\r\nCC: " + CC + "\r\nSubject: " + Subject + "\r\n\r\n" + Body;
+            form.Controls.Add(text);
+            form.Show();
+        }
+    }
+}
