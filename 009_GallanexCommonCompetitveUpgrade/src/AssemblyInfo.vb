@@ -1,5 +1,5 @@
 Public Class AssemblyInfo
-    Dim myType As Type = GetType(frmMain)
+    Dim myType As Type = GetType(AssemblyInfo)
 
     Public ReadOnly Property BetaRelease() As Boolean
         Get

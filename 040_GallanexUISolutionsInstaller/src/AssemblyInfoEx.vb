@@ -1,10 +1,10 @@
 Public Class AssemblyInfoEx
 
     ''' <summary>
-    ''' Every property that reads myType.Assembly describes the assembly that defines
-    ''' SolutionsInstaller, whichever assembly calls it.
+    ''' Every property that reads myType.Assembly describes this assembly, whichever assembly
+    ''' calls it.
     ''' </summary>
-    Dim myType As Type = GetType(SolutionsInstaller)
+    Dim myType As Type = GetType(AssemblyInfoEx)
 
     Public ReadOnly Property BetaRelease() As Boolean
         Get
@@ -32,7 +32,7 @@ Public Class AssemblyInfoEx
         Get
             'Return the version of the current Assembly through current running Exe Name.Exe (use file Properties)
             '  Gets mapped to the StringFileInfo structure parsed from the Version Resource.
-            Return System.Diagnostics.FileVersionInfo.GetVersionInfo(SolutionsInstaller.AssemblyInfo.GetType().Assembly.Location).FileVersion
+            Return System.Diagnostics.FileVersionInfo.GetVersionInfo(myType.Assembly.Location).FileVersion
         End Get
     End Property
 

@@ -6,6 +6,9 @@ Imports Microsoft.VisualBasic.Devices
 Imports Microsoft.Win32
 Imports System.Text
 
+' LogError of Gallanex.Common.WebService fills this form's (Friend) labels.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Gallanex.Common.WebService")>
+
 
 ''' <summary>
 ''' Error dialog. After it closes, the caller reads returnValue: "" means continue and "BREAK" means

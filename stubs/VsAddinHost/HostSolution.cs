@@ -50,6 +50,7 @@ namespace VsAddinHost
         public Project AddFromTemplate(string FileName, string Destination, string ProjectName, bool Exclusive)
         {
             string name = Path.GetFileNameWithoutExtension(ProjectName);
+            Destination = Destination.Replace('\\', Path.DirectorySeparatorChar);
             Directory.CreateDirectory(Destination);
             ZipFile.ExtractToDirectory(FileName, Destination);
             string template = Directory.GetFiles(Destination, "*.??proj").First();

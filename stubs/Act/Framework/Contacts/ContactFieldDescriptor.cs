@@ -3,5 +3,7 @@ namespace Act.Framework.Contacts
 {
     public class ContactFieldDescriptor
     {
+        /// <summary>The column of the Contact table the field is stored in.</summary>
+        internal string Column;
     }
 }

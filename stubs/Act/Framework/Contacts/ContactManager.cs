@@ -28,6 +28,20 @@ namespace Act.Framework.Contacts
         /// <summary>The contact record of the user logged on.</summary>
         public Contact GetMyRecord() { return Get(framework.CurrentUser.ContactID); }
 
+        /// <summary>
+        /// The field of the given real name (TABLE.COLUMN, or the column alone) when the Contact table
+        /// holds that column; else Nothing, or an error when throwIfNotFound.
+        /// </summary>
+        public ContactFieldDescriptor GetContactFieldDescriptor(string realName, bool throwIfNotFound)
+        {
+            DataTable t = framework.Store.Table("Contact");
+            string column = realName.Substring(realName.LastIndexOf('.') + 1);
+            foreach (string name in new[] { realName, column })
+                if (t.Columns.Contains(name)) return new ContactFieldDescriptor { Column = t.Columns[name].ColumnName };
+            if (throwIfNotFound) throw new System.ArgumentException("No contact field " + realName, "realName");
+            return null;
+        }
+
         public ContactList GetContactAsContactList(Contact contact) { return new ContactList(new[] { contact }); }
     }
 }
