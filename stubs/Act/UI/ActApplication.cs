@@ -144,6 +144,8 @@ namespace Act.UI
             CommandBar menus = Explorer.CommandBarCollection["Connected Menus"];
             foreach (CommandBarControl top in menus.ControlCollection[UrnMenu].SubItems)
                 if (top.IsVisible) menu.Items.Add(MenuItem(top));
+            foreach (CommandBarControl top in menus.ControlCollection)
+                if (top.Urn != UrnMenu && top.IsVisible) menu.Items.Add(MenuItem(top));
             foreach (ToolStrip t in toolBars) { Controls.Remove(t); t.Dispose(); }
             toolBars.Clear();
             foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)

@@ -3,10 +3,8 @@ namespace Act.UI.Core
 {
     public class CommandBarButton : CommandBarControl
     {
-        public string ToolTip { get; private set; }
-
         public CommandBarButton(string text, string toolTip, string category, string urn,
                                 System.Drawing.Image largeImage, System.Drawing.Image smallImage)
-            : base(text, urn) { ToolTip = toolTip; }
+            : base(text, urn) { ToolTip = toolTip; LargeImage = largeImage; SmallImage = smallImage; }
     }
 }

@@ -7,7 +7,7 @@ namespace Act.UI.Core
 {
     public class CommandBarControl
     {
-        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText }
+        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText }
 
         /// <summary>Raised after any item changes, so that the main window shows it.</summary>
         internal static event EventHandler AnyChanged;
@@ -15,19 +15,34 @@ namespace Act.UI.Core
         private readonly List<CommandBarControl> subItems = new List<CommandBarControl>();
         private bool isVisible = true, enabled = true;
 
-        internal CommandBarControl(string text, string urn) { Text = text; Urn = urn; }
+        internal CommandBarControl(string text, string urn) { this.text = text; Urn = urn; }
 
-        internal string Text { get; private set; }
+        public string Text { get { return text; } set { text = value; Changed(); } }
         internal string Urn { get; private set; }
+        private string text;
+
+        /// <summary>The command this item runs: its URN.</summary>
+        public string Command { get { return Urn; } }
+        public string ToolTip { get; set; }
+        public bool AllowCustomization { get; set; }
+        public int ControlAlignment { get; set; }
+        public int ControlType { get; set; }
+        public bool IsCollapsible { get; set; }
+        public System.Drawing.Image LargeImage { get; set; }
+        public System.Drawing.Image SmallImage { get; set; }
+        /// <summary>The item this one is a sub-item of (set by AddSubItem).</summary>
+        public CommandBarControl Parent { get; set; }
+        public System.Windows.Forms.Keys[] ShortcutKeys { get; set; } = new System.Windows.Forms.Keys[0];
 
         internal static void Changed() { if (AnyChanged != null) AnyChanged(null, EventArgs.Empty); }
 
         public CommandBarControl[] SubItems { get { return subItems.ToArray(); } }
 
-        public void AddSubItem(CommandBarControl item) { subItems.Add(item); Changed(); }
+        public void AddSubItem(CommandBarControl item) { item.Parent = this; subItems.Add(item); Changed(); }
 
         public void AddSubItem(CommandBarControl item, int position)
         {
+            item.Parent = this;
             subItems.Insert(Math.Max(0, Math.Min(position, subItems.Count)), item);
             Changed();
         }

@@ -25,7 +25,14 @@ namespace Act.UI.Core
             }
         }
 
-        internal void Add(CommandBarControl c) { Items.Add(c); CommandBarControl.Changed(); }
+        public void Add(CommandBarControl c) { Items.Add(c); CommandBarControl.Changed(); }
+
+        /// <summary>Removes a top item, or an item of any depth from its parent.</summary>
+        public void Remove(CommandBarControl c)
+        {
+            if (Items.Remove(c)) CommandBarControl.Changed();
+            else if (c != null && c.Parent != null) c.Parent.RemoveSubItem(c);
+        }
 
         public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
     }
