@@ -1,7 +1,6 @@
 // Stand-in for Act.Framework.ActFramework: the logged-on database. Its managers hold the records of the
 // data file (sample.xml) in memory; changed records are written back to the file.
 using System;
-using System.Data;
 
 namespace Act.Framework
 {
@@ -30,9 +29,9 @@ namespace Act.Framework
         {
             DataStore store = new DataStore(databaseFile);
             Users.User user = null;
-            foreach (DataRow r in store.Table("User").Rows)
-                if (string.Equals((string)r["Name"], userName, StringComparison.OrdinalIgnoreCase))
-                    user = new Users.User(new Record(store, "User", r));
+            foreach (Record r in store.Records("User"))
+                if (string.Equals((string)r.Row["Name"], userName, StringComparison.OrdinalIgnoreCase))
+                    user = new Users.User(r);
             if (user == null) throw new UnauthorizedAccessException("Unknown user: " + userName);
             Store = store;
             CurrentUser = user;

@@ -1,6 +1,7 @@
 // Part of the ACT! stand-in (no ACT! type): the database of the stand-in, typed tables read from and
 // written back to an XML data file (sample.xml ships beside Act.dll).
 using System;
+using System.Collections.Generic;
 using System.Data;
 
 namespace Act.Framework
@@ -39,6 +40,13 @@ namespace Act.Framework
         }
 
         internal DataTable Table(string name) { return Data.Tables[name]; }
+
+        /// <summary>The records of a table, in the order of the database, less those deleted since the last save.</summary>
+        internal IEnumerable<Record> Records(string table)
+        {
+            foreach (DataRow r in Table(table).Rows)
+                if (r.RowState != DataRowState.Deleted) yield return new Record(this, table, r);
+        }
 
         internal DataRow Find(string table, Guid id)
         {

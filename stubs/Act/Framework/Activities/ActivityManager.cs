@@ -2,7 +2,6 @@
 // them by date range and criteria.
 using System;
 using System.Collections.Generic;
-using System.Data;
 
 namespace Act.Framework.Activities
 {
@@ -19,13 +18,12 @@ namespace Act.Framework.Activities
         internal List<Activity> GetAll()
         {
             List<Activity> all = new List<Activity>();
-            foreach (DataRow r in framework.Store.Table("Activity").Rows)
-                if (r.RowState != DataRowState.Deleted)
-                {
-                    Activity a = new Activity(framework, new Record(framework.Store, "Activity", r));
-                    a.Record.Saved += OnSaved;
-                    all.Add(a);
-                }
+            foreach (Record r in framework.Store.Records("Activity"))
+            {
+                Activity a = new Activity(framework, r);
+                a.Record.Saved += OnSaved;
+                all.Add(a);
+            }
             return all;
         }
 
@@ -61,14 +59,14 @@ namespace Act.Framework.Activities
         public ActivityType[] GetActivityTypes(bool includeSystemTypes)
         {
             List<ActivityType> types = new List<ActivityType>();
-            foreach (DataRow r in framework.Store.Table("ActivityType").Rows) types.Add(new ActivityType((string)r["Name"]));
+            foreach (Record r in framework.Store.Records("ActivityType")) types.Add(new ActivityType((string)r.Row["Name"]));
             return types.ToArray();
         }
 
         public ActivityPriority[] GetActivityPriorities(bool includeCustom)
         {
             List<ActivityPriority> list = new List<ActivityPriority>();
-            foreach (DataRow r in framework.Store.Table("Priority").Rows) list.Add(new ActivityPriority((string)r["Name"]));
+            foreach (Record r in framework.Store.Records("Priority")) list.Add(new ActivityPriority((string)r.Row["Name"]));
             return list.ToArray();
         }
 

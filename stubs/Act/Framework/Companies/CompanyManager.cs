@@ -1,6 +1,5 @@
 // Stand-in for Act.Framework.Companies.CompanyManager: the companies of the database.
 using System.Collections.Generic;
-using System.Data;
 
 namespace Act.Framework.Companies
 {
@@ -13,8 +12,8 @@ namespace Act.Framework.Companies
         internal List<Company> GetAll()
         {
             List<Company> all = new List<Company>();
-            foreach (DataRow r in framework.Store.Table("Company").Rows)
-                all.Add(new Company(new Record(framework.Store, "Company", r)));
+            foreach (Record r in framework.Store.Records("Company"))
+                all.Add(new Company(r));
             return all;
         }
     }

@@ -20,8 +20,8 @@ namespace Act.Framework.Contacts
         internal ContactList GetAll()
         {
             List<Contact> all = new List<Contact>();
-            foreach (DataRow r in framework.Store.Table("Contact").Rows)
-                all.Add(new Contact(new Record(framework.Store, "Contact", r)));
+            foreach (Record r in framework.Store.Records("Contact"))
+                all.Add(new Contact(r));
             return new ContactList(all);
         }
 

@@ -1,6 +1,5 @@
 // Stand-in for Act.Framework.Groups.GroupManager: the groups of the database.
 using System.Collections.Generic;
-using System.Data;
 
 namespace Act.Framework.Groups
 {
@@ -13,8 +12,8 @@ namespace Act.Framework.Groups
         internal List<Group> GetAll()
         {
             List<Group> all = new List<Group>();
-            foreach (DataRow r in framework.Store.Table("Group").Rows)
-                all.Add(new Group(new Record(framework.Store, "Group", r)));
+            foreach (Record r in framework.Store.Records("Group"))
+                all.Add(new Group(r));
             return all;
         }
     }

@@ -1,6 +1,5 @@
 // Stand-in for Act.Framework.Opportunities.OpportunityManager: the opportunities of the database.
 using System.Collections.Generic;
-using System.Data;
 
 namespace Act.Framework.Opportunities
 {
@@ -13,8 +12,8 @@ namespace Act.Framework.Opportunities
         internal List<Opportunity> GetAll()
         {
             List<Opportunity> all = new List<Opportunity>();
-            foreach (DataRow r in framework.Store.Table("Opportunity").Rows)
-                all.Add(new Opportunity(new Record(framework.Store, "Opportunity", r)));
+            foreach (Record r in framework.Store.Records("Opportunity"))
+                all.Add(new Opportunity(r));
             return all;
         }
     }

@@ -1,6 +1,5 @@
 // Stand-in for Act.Framework.Users.UserManager: the users of the database.
 using System.Collections.Generic;
-using System.Data;
 
 namespace Act.Framework.Users
 {
@@ -15,8 +14,8 @@ namespace Act.Framework.Users
             get
             {
                 List<User> all = new List<User>();
-                foreach (DataRow r in framework.Store.Table("User").Rows)
-                    all.Add(new User(new Record(framework.Store, "User", r)));
+                foreach (Record r in framework.Store.Records("User"))
+                    all.Add(new User(r));
                 return all.ToArray();
             }
         }
