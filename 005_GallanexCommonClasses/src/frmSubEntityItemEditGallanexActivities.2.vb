@@ -139,7 +139,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
         Me.EntityBindingSource = Nothing
     End Sub
 
-    Public Function GetEntityGridEx() As GridEX
+    Public Function GetEntityGridEx() As Janus.Windows.GridEX.GridEX
         Return Me._EntityGridEx
     End Function
 
@@ -236,11 +236,11 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
 #Region "Entity Control Shared  Properties"
 
-    Private Property EntityGridEx As GridEX
+    Private Property EntityGridEx As Janus.Windows.GridEX.GridEX
         Get
             Return Me._EntityGridEx
         End Get
-        Set(ByVal value As GridEX)
+        Set(ByVal value As Janus.Windows.GridEX.GridEX)
             Me._EntityGridEx = value
         End Set
     End Property

@@ -81,6 +81,22 @@ Public Class ACTData
         LST_GROUP
         LST_OPPORTUNITY
         TBL_CUSTOMPARENT
+        ' Names the main plug-in's views (Gallanex.UI.Impact) pass that no folder declared; new values.
+        ActContactContact = 100
+        ActHistory = 101
+        ActNote = 102
+        ActProgram = 103
+        Company = 104
+        Contact = 105
+        Contact_Contact = 106
+        CustomTables = 107
+        Group = 108
+        History = 109
+        Note = 110
+        tCon_x_Con = 111
+        tCustomSubEntity = 112
+        tHistory = 113
+        tNote = 114
     End Enum
 
     ''' <summary>

@@ -217,7 +217,7 @@ Partial Public Class Activities
     ''' chooser. Existing columns are matched case-insensitively by DataMember, so repeated calls
     ''' never add duplicates.
     ''' </summary>
-    Public Shared Sub SyncColumnForCustomFields(ByVal mGrid As GridEX)
+    Public Shared Sub SyncColumnForCustomFields(ByVal mGrid As Janus.Windows.GridEX.GridEX)
         Try
             Dim lGroupExists As Boolean = False
             Dim lCompaniesExists As Boolean = False
@@ -308,7 +308,7 @@ Partial Public Class Activities
     ''' whenever the column was missing before the sync, even when the sync does not add it. Only
     ''' the six summary names can be added.
     ''' </summary>
-    Public Shared Function SyncColumnsInGridex(ByVal sColumnDataMember As String, ByVal mGrid As GridEX) As Boolean
+    Public Shared Function SyncColumnsInGridex(ByVal sColumnDataMember As String, ByVal mGrid As Janus.Windows.GridEX.GridEX) As Boolean
         Try
             Dim lColumnAdded As Boolean = False
             Dim lColumnExists As Boolean = False
@@ -334,7 +334,7 @@ Partial Public Class Activities
         End Try
     End Function
 
-    Public Shared Sub SyncContactsTableWithGridEx(ByVal HostFramework As ActFramework, ByVal m_gridEx As GridEX, ByVal dsTasks As DataSet, ByVal sDataMembers As String)
+    Public Shared Sub SyncContactsTableWithGridEx(ByVal HostFramework As ActFramework, ByVal m_gridEx As Janus.Windows.GridEX.GridEX, ByVal dsTasks As DataSet, ByVal sDataMembers As String)
         Try
             ' Only the first child table is read. A nonzero count converts to True.
             If m_gridEx.RootTable.ChildTables.Count Then
@@ -369,7 +369,7 @@ Partial Public Class Activities
         End Try
     End Sub
 
-    Public Shared Sub SyncTasksTableWithGridEx(ByVal HostFramework As ActFramework, ByVal m_gridEx As GridEX, ByVal dsTasks As DataSet, ByVal sDataMembers As String)
+    Public Shared Sub SyncTasksTableWithGridEx(ByVal HostFramework As ActFramework, ByVal m_gridEx As Janus.Windows.GridEX.GridEX, ByVal dsTasks As DataSet, ByVal sDataMembers As String)
         Try
             Dim oFld As ContactFieldDescriptor
             For Each mCol As GridEXColumn In m_gridEx.RootTable.Columns

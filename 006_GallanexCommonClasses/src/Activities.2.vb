@@ -348,7 +348,7 @@ Partial Public Class Activities
     ''' Creates and saves an activity for the current view's contacts, then opens it in the chosen
     ''' editor. Only the ACT style skips the save and uses Act's own dialog.
     ''' </summary>
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,
@@ -406,7 +406,7 @@ Partial Public Class Activities
         Return Nothing
     End Function
 
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,
@@ -462,7 +462,7 @@ Partial Public Class Activities
     ''' <summary>
     ''' The caller supplies the time range and contacts, and they are saved before the editor opens.
     ''' </summary>
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,
@@ -522,7 +522,7 @@ Partial Public Class Activities
         Return Nothing
     End Function
 
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,
@@ -579,7 +579,7 @@ Partial Public Class Activities
         Return Nothing
     End Function
 
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,
@@ -633,7 +633,7 @@ Partial Public Class Activities
     ''' Returns a success flag and not the activity. The ACT path returns True as soon as Act's
     ''' dialog is started.
     ''' </summary>
-    Public Shared Function NewActivity(HostApplication As UI.ActApplication,
+    Public Shared Function NewActivity(HostApplication As Act.UI.ActApplication,
                                        HostFramework As ActFramework,
                                        EntityDataMode As GallanexEnumorators.EntityDataMode,
                                        aActivityType As ActivityType,

@@ -352,7 +352,7 @@ Partial Public Class Activities
     ''' given, and returns the chosen contacts, or Nothing on cancel. The activity itself is not
     ''' changed here.
     ''' </summary>
-    Public Shared Function AddContactsToActivity(ByRef HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Activity As Activity) As ContactList
+    Public Shared Function AddContactsToActivity(ByRef HostApplication As Act.UI.ActApplication, ByVal HostFramework As ActFramework, ByVal Activity As Activity) As ContactList
 
         Try
 

@@ -114,7 +114,7 @@ Partial Public Class Activities
 
     End Function
 
-    Friend Shared Function PopulateDataRowFromActivityContacts(ByRef HostApplication As ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByRef cDataRow As DataRow, ByVal cActivity As Activity, ByRef mGridex As GridEX, ByVal sDataMembers As String)
+    Friend Shared Function PopulateDataRowFromActivityContacts(ByRef HostApplication As ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByRef cDataRow As DataRow, ByVal cActivity As Activity, ByRef mGridex As Janus.Windows.GridEX.GridEX, ByVal sDataMembers As String)
         Try
             Dim blnShow As Boolean = True
             ' A private activity is shown only to its organizer. For anyone else the row is left

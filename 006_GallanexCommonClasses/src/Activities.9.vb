@@ -57,7 +57,7 @@ Partial Public Class Activities
  ByRef cContactRow As DataRow, _
  ByRef cActivityContact As Act.Framework.Activities.ActivityContact, _
  ByVal cActivityID As Guid, _
- ByVal m_Grid As GridEX, _
+ ByVal m_Grid As Janus.Windows.GridEX.GridEX, _
  sDataMembers As String, _
  ByVal lPullContactFields As Boolean)
 
@@ -129,7 +129,7 @@ Partial Public Class Activities
                                                     ByRef cRow As DataRow, _
 ByRef cActivity As Act.Framework.Activities.Activity, _
 ByVal lShowActColorRules As Boolean, _
-ByVal m_Grid As GridEX, _
+ByVal m_Grid As Janus.Windows.GridEX.GridEX, _
 sDataMembers As String, _
 ByVal lPullContactFields As Boolean, _
 ByVal ProjectSubEntity As CustomSubEntityGallanex, _
@@ -146,7 +146,7 @@ ByVal HourFormat As Integer)
                                         ByRef cRow As DataRow, _
                                         ByRef cActivity As Act.Framework.Activities.Activity, _
                                         ByVal lShowActColorRules As Boolean, _
-                                        ByVal m_Grid As GridEX, _
+                                        ByVal m_Grid As Janus.Windows.GridEX.GridEX, _
                                         sDataMembers As String, _
                                         ByVal lPullContactFields As Boolean, _
                                         ByVal ProjectSubEntity As CustomSubEntityGallanex, _

@@ -7,21 +7,21 @@ Public Class frmChangeContacts
     Private HostApplication As ActApplication
     Private HostFramework As ActFramework
 
-    Private ContactList As Contacts.ContactList = Nothing
+    Private ContactList As Act.Framework.Contacts.ContactList = Nothing
     ''' <summary>
     ''' ContactListAdd starts as Nothing, so the add picker opens with nothing selected and
     ''' SelectedContactsAdd is Nothing until a pick is confirmed.
     ''' </summary>
-    Private ContactListAdd As Contacts.ContactList = Nothing
+    Private ContactListAdd As Act.Framework.Contacts.ContactList = Nothing
 
 #Region " Properties "
-    Public ReadOnly Property SelectedContacts() As Contacts.ContactList
+    Public ReadOnly Property SelectedContacts() As Act.Framework.Contacts.ContactList
         Get
             Return ContactList
         End Get
     End Property
 
-    Public ReadOnly Property SelectedContactsAdd() As Contacts.ContactList
+    Public ReadOnly Property SelectedContactsAdd() As Act.Framework.Contacts.ContactList
         Get
             Return ContactListAdd
         End Get
@@ -160,7 +160,7 @@ Public Class frmChangeContacts
         txtAttachedTo_ButtonClick()
     End Sub
 
-    Public Function AttachedToText(ByVal cContactList As Contacts.ContactList) As String
+    Public Function AttachedToText(ByVal cContactList As Act.Framework.Contacts.ContactList) As String
 
         ' Contact List Name = Last, First;
 

@@ -94,7 +94,7 @@ Public Class frmHistoryChange
     End Property
 
 
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal history As Histories.History)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal history As Act.Framework.Histories.History)
 
         Me.InitializeComponent()
 

@@ -162,7 +162,7 @@ Public Class Companies
 #End If
         Dim frm As New frmSelectGroupCompany(HostFramework, sEntityType)
         frm.SelectedCompanies = cCompanyList
-        frm.SelectedEntityType = frmSelectGroupCompany.EntityType.None
+        frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
         If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Return frm.SelectedCompanies
         Else

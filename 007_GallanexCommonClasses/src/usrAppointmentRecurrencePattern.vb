@@ -20,7 +20,7 @@ Public Class usrAppointmentRecurrencePattern
 #Region " Private Variables "
   Private _ACTField As String = "ACTIVITY Recurrence Pattern"
   Private _RecurSourceActivityId As Guid
-  Private _Activity As Activities.Activity
+  Private _Activity As Act.Framework.Activities.Activity
   ''' <summary>
   ''' The three combined masks are the combo values for the "Day", "Weekday" and "Weekend day"
   ''' entries. UpdateActivityRecurSpec matches them back to typed days, and SetRecurrenceValues
@@ -46,11 +46,11 @@ Or Janus.Windows.Schedule.ScheduleDayOfWeek.Friday Or Janus.Windows.Schedule.Sch
   Private weekEndDayOption As Janus.Windows.Schedule.ScheduleDayOfWeek = Janus.Windows.Schedule.ScheduleDayOfWeek.Sunday _
   Or Janus.Windows.Schedule.ScheduleDayOfWeek.Saturday
 
-Public Property Activity() As Activities.Activity
+Public Property Activity() As Act.Framework.Activities.Activity
         Get
             Return _Activity
         End Get
-        Set(ByVal Value As Activities.Activity)
+        Set(ByVal Value As Act.Framework.Activities.Activity)
             _Activity = Value
             ' PopulateCombos must run first. SetRecurrenceValues picks SelectedValue from the
             ' items it adds, and both read Activity, so the field is assigned before either call.

@@ -19,7 +19,7 @@ Partial Public Class Opportunities
     ''' group, company and product columns are filled, and sDataMembers names the extra columns to
     ''' fill even when they are hidden.
     ''' </summary>
-    Public Shared Sub PopulateOpportunityRowGridExMutable(ByVal HostFramework As ActFramework, ByRef cRow As DataRow, ByRef cOpportunity As Act.Framework.Opportunities.Opportunity, ByVal m_Grid As GridEX, ByVal sDataMembers As String, ByVal RTFBox As System.Windows.Forms.RichTextBox, ByVal lPullActivities As Boolean, ByVal lPullAssociatedGroups As Boolean, ByVal lPullAssociatedCompanies As Boolean, ByVal lPullProductInfo As Boolean, ByVal lPullContacts As Boolean, ByVal lPullCompanies As Boolean, ByVal lPullGroups As Boolean)
+    Public Shared Sub PopulateOpportunityRowGridExMutable(ByVal HostFramework As ActFramework, ByRef cRow As DataRow, ByRef cOpportunity As Act.Framework.Opportunities.Opportunity, ByVal m_Grid As Janus.Windows.GridEX.GridEX, ByVal sDataMembers As String, ByVal RTFBox As System.Windows.Forms.RichTextBox, ByVal lPullActivities As Boolean, ByVal lPullAssociatedGroups As Boolean, ByVal lPullAssociatedCompanies As Boolean, ByVal lPullProductInfo As Boolean, ByVal lPullContacts As Boolean, ByVal lPullCompanies As Boolean, ByVal lPullGroups As Boolean)
         ' Every write below belongs to one edit, which EndEdit commits at the end of the method.
         cRow.BeginEdit()
         If lPullContacts Then

@@ -67,7 +67,7 @@ Public Class frmSubEntityItemEditGallanexProducts
     Friend _EntityTabMode As GallanexEnumorators.EntityTabMode = GallanexEnumorators.EntityTabMode.Detail
     Private _EntityManagerOpportunityProduct As CustomSubEntityManager(Of OpportunityProduct)
     Private _EntityDescriptor As CustomEntityDescriptor
-    Private _EntityGridEx As GridEX
+    Private _EntityGridEx As Janus.Windows.GridEX.GridEX
     Private _ParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
     Private _ParentEntityItem As CustomSubEntityGallanex = Nothing
     Private _ACTTable As String = String.Empty
@@ -157,7 +157,7 @@ Public Class frmSubEntityItemEditGallanexProducts
         Return EntityBindingSource
     End Function
 
-    Public Function GetEntityGridEx() As GridEX
+    Public Function GetEntityGridEx() As Janus.Windows.GridEX.GridEX
         Return _EntityGridEx
     End Function
 
@@ -223,11 +223,11 @@ Public Class frmSubEntityItemEditGallanexProducts
         End Set
     End Property
 
-    Private Property EntityGridEx() As GridEX
+    Private Property EntityGridEx() As Janus.Windows.GridEX.GridEX
         Get
             Return _EntityGridEx
         End Get
-        Set(ByVal value As GridEX)
+        Set(ByVal value As Janus.Windows.GridEX.GridEX)
             _EntityGridEx = value
         End Set
     End Property
@@ -556,7 +556,7 @@ Public Class frmSubEntityItemEditGallanexProducts
                    ByVal Opportunity As Act.Framework.Opportunities.Opportunity, _
                    ByVal cParentEntityManager As CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex), _
                    ByVal cParentEntityItem As CustomSubEntityGallanex, _
-                   ByVal cEntityGridEx As GridEX, _
+                   ByVal cEntityGridEx As Janus.Windows.GridEX.GridEX, _
                    ByVal Preferences_Entity As Preferences_View, _
                    ByVal Preferences As Preferences_Impact, _
                    ByVal CurrentLayoutFileName As String)

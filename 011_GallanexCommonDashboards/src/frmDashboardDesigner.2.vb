@@ -416,7 +416,7 @@ Partial Public Class frmDashboardDesigner
 
     End Sub
 
-    Sub MyBase_Load()
+    Sub MyBase_Load() Handles Me.Load
         Try
             ' Repeat calls do nothing. The flag is set before the mode-specific work, so a
             ' failure below still marks the form as loaded.

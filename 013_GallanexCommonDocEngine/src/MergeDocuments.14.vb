@@ -73,7 +73,7 @@ End Enum
     ''' cells, and the return value becomes EmptyReturnString. A Nothing or empty list returns
     ''' String.Empty and leaves the document untouched.
     ''' </summary>
-    Private Function MergeWordVariableChildActivityList(oWord As Object, FieldName As String, ActivityList As Act.Framework.Activities.ActivityList, AutoExpandWordTable As Boolean, CurrentFieldValue As String, Preferences As DataSets.PreferencesDataSet) As String
+    Private Function MergeWordVariableChildActivityList(oWord As Object, FieldName As String, ActivityList As Act.Framework.Activities.ActivityList, AutoExpandWordTable As Boolean, CurrentFieldValue As String, Preferences As PreferencesDataSet) As String
 
 
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

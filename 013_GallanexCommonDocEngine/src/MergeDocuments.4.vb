@@ -181,10 +181,10 @@ Partial Public Class MergeDocuments
     ''' <param name="PreferencesPrint"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Shared Function MergeStringUsingBrackets(ByVal RawTextString As String, _
+    Public Overloads Shared Function MergeStringUsingBrackets(ByVal RawTextString As String, _
                                                     ByVal LeftBracket As String, _
                                                     ByVal RightBracket As String, _
-                                                    ByVal cRow As Data.DataRow, _
+                                                    ByVal cRow As System.Data.DataRow, _
                                                     ByVal PreferencesPrint As PreferencesDataSet) As String
 
         ' This overload is Shared and reads only cRow. It uses no instance state such as
@@ -246,7 +246,7 @@ Partial Public Class MergeDocuments
     ''' <param name="PreferencesPrint"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function MergeStringUsingBrackets(ByVal RawTextString As String, _
+    Public Overloads Function MergeStringUsingBrackets(ByVal RawTextString As String, _
                                             ByVal LeftBracket As String, _
                                             ByVal RightBracket As String, _
                                             ByVal cSubItem As CustomSubEntityGallanex, _
@@ -521,7 +521,7 @@ Partial Public Class MergeDocuments
     ''' <param name="Preferences"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function MergeStringUsingBrackets(ByVal RawTextString As String, _
+    Public Overloads Function MergeStringUsingBrackets(ByVal RawTextString As String, _
                                       ByVal LeftBracket As String, _
                                       ByVal RightBracket As String, _
                                       ByVal Contact As Contact, _

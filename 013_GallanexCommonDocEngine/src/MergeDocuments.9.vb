@@ -44,7 +44,7 @@ Partial Public Class MergeDocuments
 										   ByVal PropertyName as string,
 										   ByVal AutoExpandWordTable As Boolean, _
 											 ByVal CurrentFieldValue as string, _
-										   ByVal Preferences As dsUserSettings.PreferencesDataSet) As String
+										   ByVal Preferences As PreferencesDataSet) As String
 		Try
 			Dim oSubEntityForm As frmSubEntityItemEditGallanex = Nothing
 			Try

@@ -201,4 +201,76 @@ Partial Public Class frmDialogPrintEntityDS
     End Sub
 #End Region
 
+#Region " events "
+
+    ''' <summary>
+    ''' Makes the report file named in the current reports folder the form's report: its layout is
+    ''' loaded and the filter pane shows its tables (UpdateReportFilter).
+    ''' </summary>
+    Private Sub SelectReport(ByVal reportFileName As String)
+        If String.IsNullOrEmpty(reportFileName) Then Exit Sub
+        TemplateNameAndPath = Path.Combine(CurrentReportsFolder, reportFileName)
+        UpdateReportFilter()
+    End Sub
+
+    Private Sub uiLstReports_DoubleClick(sender As Object, e As EventArgs) Handles uiLstReports.DoubleClick
+        If uiLstReports.SelectedItem IsNot Nothing Then SelectReport(uiLstReports.SelectedItem.ToString)
+    End Sub
+
+    Private Sub GridExReports_SelectionChanged(sender As Object, e As EventArgs) Handles GridExReports.SelectionChanged
+        Try
+            Dim row As Janus.Windows.GridEX.GridEXRow = GridExReports.GetRow()
+            If row IsNot Nothing AndAlso row.Cells(0).Value IsNot Nothing Then SelectReport(row.Cells(0).Value.ToString)
+        Catch ex As Exception
+            LogError.Write(ex, "GridExReports_SelectionChanged")
+        End Try
+    End Sub
+
+    Private Sub GridExReports_DoubleClick(sender As Object, e As EventArgs) Handles GridExReports.DoubleClick
+        GridExReports_SelectionChanged(sender, e)
+    End Sub
+
+    ''' <summary>The previewed document opens in the program the system keeps for it.</summary>
+    Private Sub PdfViewer1_DoubleClick(sender As Object, e As EventArgs) Handles PdfViewer1.DoubleClick
+        Try
+            If Not String.IsNullOrEmpty(PreviewDocumentPath) AndAlso File.Exists(PreviewDocumentPath) Then
+                Process.Start(PreviewDocumentPath)
+            End If
+        Catch ex As Exception
+            LogError.Write(ex, "PdfViewer1_DoubleClick")
+        End Try
+    End Sub
+
+    ''' <summary>The report filter pane belongs to the Reports tab.</summary>
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
+        lShowReports = TabControl1.SelectedTab Is TabPage2
+        pnlReportFilter.Visible = lShowReports
+    End Sub
+
+    ''' <summary>
+    ''' "Add an existing Act template": a template from the ACT! workgroup's templates folder is
+    ''' copied into this entity's template folder (the shared one when preferences are shared) and
+    ''' added to the templates list.
+    ''' </summary>
+    Private Sub uiBtnAddTemplate_Click(sender As Object, e As EventArgs) Handles uiBtnAddTemplate.Click
+        Try
+            Using dialog As New OpenFileDialog
+                dialog.InitialDirectory = HostFramework.SupplementalFileManager.Workgroup.Path & "\templates\"
+                dialog.Title = "Select template"
+                dialog.Filter = "Templates (*.adt;*.tpl;*.rtf;*.doc;*.docx;*.htm)|*.adt;*.tpl;*.rtf;*.doc;*.docx;*.htm|All Files|*.*"
+                If dialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                Dim folder As String = If(Preferences.SharedPreferences, PreferencesEntity.PreferenceFolderShared, PreferencesEntity.PreferenceFolder)
+                If Not Directory.Exists(folder) Then Directory.CreateDirectory(folder)
+                Dim newFileName As String = Path.GetFileName(dialog.FileName)
+                File.Copy(dialog.FileName, Path.Combine(folder, newFileName), True)
+                If Not uiLstTemplates.Items.Contains(newFileName) Then uiLstTemplates.Items.Add(newFileName)
+                uiLstTemplates.SelectedItem = newFileName
+            End Using
+        Catch ex As Exception
+            LogError.Write(ex, "uiBtnAddTemplate_Click")
+        End Try
+    End Sub
+
+#End Region
+
 End Class

@@ -45,7 +45,7 @@ Partial Public Class frmDialogPrintEntityDS
     Private _EntityListChild As Act.Framework.CustomEntities.CustomEntityList(Of Classes.CustomSubEntityGallanex)
     Private TemplateNameAndPath As String
     Private CurrentReportsFolder As String
-    Private PreferencesEntity As Preferences_View 'this holds the user preferences
+    Private PreferencesEntity As Gallanex.Common.Classes.Preferences_View 'this holds the user preferences
     Private Preferences As Preferences_Impact
     Private PreferencesPrint As PreferencesDataSet
     ''' <summary>
@@ -82,7 +82,7 @@ Partial Public Class frmDialogPrintEntityDS
     Private Property PreviewDocumentPath As String
 
     Private Report As Global.Gallanex.Common.Reporting.Gallanex.ReportDesigner.XtraReportACT
-    Private PreferencesReportRuntime As Preferences_View
+    Private PreferencesReportRuntime As Gallanex.Common.Classes.Preferences_View
     Private QueryStatistics As ActiveDatabaseSoftware.ActiveQueryBuilder.QueryStatistics
     Private CurrentUserSecurityRole As SecurityRoles
     Private usrListDataTables As Gallanex.Common.Reporting.CustomControls.usrListDataTables

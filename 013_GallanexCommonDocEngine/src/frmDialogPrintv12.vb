@@ -40,7 +40,7 @@ Public Class frmDialogPrintv12
 #End Region
 
     Sub New(ByVal HostFramework As ActFramework, ByVal HostApplication As ActApplication,
-            ByVal Opportunity As Opportunity, ByVal sDocumentSubject As String, ByVal PreferencesPrint As PreferencesDataSet, Preferences)
+            ByVal Opportunity As Opportunity, ByVal sDocumentSubject As String, ByVal PreferencesPrint As PreferencesDataSet, ByVal Preferences As Object)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()

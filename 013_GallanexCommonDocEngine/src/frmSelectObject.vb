@@ -1,3 +1,4 @@
+Imports Gallanex.Common.DocEngine.DocEngine
 Imports Act.Framework
 Imports Act.Framework.Activities
 Imports Act.Framework.Opportunities

@@ -42,7 +42,7 @@ Public Class usrViewReports
         Me.HostFramework = HostFramework
     End Sub
 
-    Public Sub setPreferences(ByVal Preferences As Preferences_View)
+    Public Sub setPreferences(ByVal Preferences As Gallanex.Common.Classes.Preferences_View)
         Me.Preferences = Preferences
     End Sub
 

@@ -199,11 +199,11 @@ Public Class ScheduleFunctions
 
     End Sub
     Public Shared Sub PrintPreviewDaily(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal sDatabaseName As String, ByVal sTemplatename As String, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean)
-        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDual
+        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDualwithTitle
         Try
-            oForm = New Gallanex.Common.Utilities.frmProgressBarDual
+            oForm = New Gallanex.Common.Utilities.frmProgressBarDualwithTitle
             oForm.Text = "Printing Calendar"
-            oForm.lblBottom.Text = "Populating Week"
+            oForm.lbl2.Text = "Populating Week"
             oForm.ProgressBar1.Maximum = 10
             oForm.ProgressBar1.Value = 0
             oForm.Visible = True
@@ -271,11 +271,11 @@ Public Class ScheduleFunctions
     ''' </summary>
     Public Shared Sub PrintPreviewWorkWeek(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal sDatabaseName As String, ByVal sTemplatename As String, ByVal nTotalWorkWeekDays As Integer, ByVal dFirstMonth As DateTime, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean)
 
-        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDual
+        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDualwithTitle
         Try
-            oForm = New Gallanex.Common.Utilities.frmProgressBarDual
+            oForm = New Gallanex.Common.Utilities.frmProgressBarDualwithTitle
             oForm.Text = "Printing Calendar"
-            oForm.lblBottom.Text = "Populating Week"
+            oForm.lbl2.Text = "Populating Week"
             oForm.ProgressBar1.Maximum = 10
             oForm.ProgressBar1.Value = 0
             oForm.Visible = True
@@ -339,12 +339,12 @@ Public Class ScheduleFunctions
     ''' </summary>
     Public Shared WithEvents SchedulePrintDocument1 As Janus.Windows.Schedule.SchedulePrintDocument = New Janus.Windows.Schedule.SchedulePrintDocument
     Public Shared Sub PrintPreviewWeek(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal sDatabaseName As String, ByVal sTemplatename As String, ByVal dFirstMonth As DateTime, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean)
-        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDual
+        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDualwithTitle
         Try
 
-            oForm = New Gallanex.Common.Utilities.frmProgressBarDual
+            oForm = New Gallanex.Common.Utilities.frmProgressBarDualwithTitle
             oForm.Text = "Printing Calendar"
-            oForm.lblBottom.Text = "Populating Week"
+            oForm.lbl2.Text = "Populating Week"
             oForm.ProgressBar1.Maximum = 10
             oForm.ProgressBar1.Value = 0
             oForm.Visible = True
@@ -398,11 +398,11 @@ Public Class ScheduleFunctions
     ''' week's dates.
     ''' </summary>
     Public Shared Sub PrintPreviewMonth(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal sDatabaseName As String, ByVal sTemplatename As String, ByVal dFirstMonth As DateTime, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean)
-        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDual
+        Dim oForm As Gallanex.Common.Utilities.frmProgressBarDualwithTitle
         Try
-            oForm = New Gallanex.Common.Utilities.frmProgressBarDual
+            oForm = New Gallanex.Common.Utilities.frmProgressBarDualwithTitle
             oForm.Text = "Exporting to Excel"
-            oForm.lblBottom.Text = "Populating Week"
+            oForm.lbl2.Text = "Populating Week"
             oForm.ProgressBar1.Maximum = 10
             oForm.ProgressBar1.Value = 0
             oForm.Visible = True
@@ -460,7 +460,7 @@ Public Class ScheduleFunctions
     ''' columns starting at nColumnPostion. On return nRowPostion points just past the last row
     ''' written, so consecutive calls stack the weeks.
     ''' </summary>
-    Public Shared Sub PopulateWeek(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal WeekCounter As Integer, ByVal nNumberOfDaysinWeek As Integer, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean, ByVal oProgressDual As Gallanex.Common.Utilities.frmProgressBarDual)
+    Public Shared Sub PopulateWeek(ByVal Schedule As Janus.Windows.Schedule.Schedule, ByVal WeekCounter As Integer, ByVal nNumberOfDaysinWeek As Integer, ByVal sFontName As String, ByVal sFontSize As String, ByVal lShowTime As Boolean, ByVal oProgressDual As Gallanex.Common.Utilities.frmProgressBarDualwithTitle)
         '///    TAKES IN A CALENDAR AND WEEK NUMBER
         '   CALENDARS ALSO CALL THIS IN SERIES DO WEEK 1, WEEK 2 ETC AS WE PAGE THROUGH MONTH IN PRINT PREVIEW
 
@@ -480,7 +480,7 @@ Public Class ScheduleFunctions
         Try
             oProgressDual.ProgressBar2.Value = 0 '//  we could capture the exact number of rows
             ' Dates(WeekCounter * 7) is the first date of this week; for week 2 that is index 14.
-            oProgressDual.lblBottom.Text = "Activities begining " & Schedule.Dates(0 + WeekCounter * 7).Date.ToShortDateString
+            oProgressDual.lbl2.Text = "Activities begining " & Schedule.Dates(0 + WeekCounter * 7).Date.ToShortDateString
             oProgressDual.Invalidate()
             ' Lets the progress form repaint before the long run of Excel calls.
             Windows.Forms.Application.DoEvents()

@@ -28,10 +28,10 @@ Public Class DataManager
             ' HDR=Yes takes the first row as column names. IMEX=1 reads mixed-type columns as
             ' text.
             Dim ConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strFilePath & ";" & "Extended Properties=""Excel 8.0;HDR=Yes;IMEX=1"""
-            Dim myConn As New Data.OleDb.OleDbConnection(ConnectionString)
+            Dim myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
             myConn.Open()
-            Dim myCmd As New Data.OleDb.OleDbCommand("SELECT * FROM [Exportation_Excel]", myConn)
-            Dim da As New Data.OleDb.OleDbDataAdapter
+            Dim myCmd As New System.Data.OleDb.OleDbCommand("SELECT * FROM [Exportation_Excel]", myConn)
+            Dim da As New System.Data.OleDb.OleDbDataAdapter
             da.SelectCommand = myCmd
             Dim ds As New DataSet
             da.Fill(ds)
@@ -59,14 +59,14 @@ Public Class DataManager
             "Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};Extended" & _
             " Properties=""Excel 8.0;HDR=Yes;IMEX=1""", strFilePath)
 
-            Dim myConn As New Data.OleDb.OleDbConnection(ConnectionString)
+            Dim myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
             myConn.Open()
             ' The brackets quote the sheet name, and a "]" inside would end the identifier early.
             ' A Nothing name gives "[]", which fails and is reported.
             If strSheetName IsNot Nothing Then strSheetName = strSheetName.Replace("]", "")
-            Dim myCmd As New Data.OleDb.OleDbCommand(String.Format("SELECT * " & _
+            Dim myCmd As New System.Data.OleDb.OleDbCommand(String.Format("SELECT * " & _
             "FROM [{0}]", strSheetName), myConn)
-            Dim da As New Data.OleDb.OleDbDataAdapter
+            Dim da As New System.Data.OleDb.OleDbDataAdapter
             da.SelectCommand = myCmd
             Dim ds As New DataSet
             da.Fill(ds)

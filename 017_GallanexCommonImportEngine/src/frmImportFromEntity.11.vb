@@ -48,13 +48,13 @@ Partial Public Class frmImportFromEntity
             Dim EntityBindingSource As New BindingSource
             ' New records come from AddNew on this binding source, so they are created through
             ' this entity list.
-            Dim EntityList As CustomEntityList(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityList(gEntityManager, Nothing, Nothing)
+            Dim EntityList As CustomEntityList(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityList(gEntityManager, Nothing, Nothing)
             EntityBindingSource.DataSource = EntityList
             StartTime = Now()
             Dim RowCount As Integer = 0
             If LogFile Then Log("============================DataRow For")
             ' Only Tables(0) is read, and each of its rows maps to exactly one custom record.
-            For Each DataRow As Data.DataRow In ImportedData.Tables(0).Rows
+            For Each DataRow As System.Data.DataRow In ImportedData.Tables(0).Rows
                 ' Cancellation is checked only at the start of a row, so a row already in progress
                 ' is always finished and saved.
                 If bgwCompany.CancellationPending Then
@@ -75,7 +75,7 @@ Partial Public Class frmImportFromEntity
                 ' column reads "true" in any case. Null cells are stored as empty strings so that
                 ' positions stay in step with EntityFields, which the ID lookup below indexes
                 ' into.
-                For Each DataRow1 As Data.DataRow In Mappings.Tables(0).Rows
+                For Each DataRow1 As System.Data.DataRow In Mappings.Tables(0).Rows
                     If Not DataRow1.Item(2) Is DBNull.Value Then
                         If DataRow1.Item(2).ToString().ToUpper() = "True".ToUpper() Then
                             If Not DataRow.Item(DataRow1.Item(0)) Is DBNull.Value Then
@@ -93,7 +93,7 @@ Partial Public Class frmImportFromEntity
                 If EntityFields.Contains(gStrTableName & "ID") Then
                     If LogFile Then Log("============================Get new entity row")
                     Dim key As Guid = New Guid(alRowData(EntityFields.IndexOf(gStrTableName & "ID")).ToString)
-                    oCustomEntity = CustomSubEntity.GetCustomSubEntityByGuid(key, gEntityManager)
+                    oCustomEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(key, gEntityManager)
                 Else
                     If LogFile Then Log("============================Get entity row")
                     ' Without an ID key, the record is matched on the collected key values
@@ -113,7 +113,7 @@ Partial Public Class frmImportFromEntity
                 ' and only new records receive field values.
                 If ChildIndexSelected <> 0 Or NewRecord Then
                     If LogFile Then Log("============================ImportRow For")
-                    For Each DataRow1 As Data.DataRow In Mappings.Tables(0).Rows
+                    For Each DataRow1 As System.Data.DataRow In Mappings.Tables(0).Rows
                         ' A mapping row with no target field is ignored.
                         If DataRow1.Item(1).ToString() = "" Then
 
@@ -128,7 +128,7 @@ Partial Public Class frmImportFromEntity
                             ' that caption is used, because of the Exit For below.
                             For intCol As Integer = 0 To ImportedData.Tables(0).Columns.Count - 1
                                 If ImportedData.Tables(0).Columns.Item(intCol).Caption.ToString() = ImportData Then
-                                    Dim FieldID As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(StrFieldName, gEntityManager)
+                                    Dim FieldID As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString(StrFieldName, gEntityManager)
 
                                     ' "Record Manager" is handled by name before any field-type
                                     ' check. An unknown user leaves the manager as it was, and
@@ -153,7 +153,7 @@ Partial Public Class frmImportFromEntity
                                                         Dim [Char] As String = Nothing
                                                         [Char] = DataRow.Item(intCol).ToString
                                                         If [Char].Trim <> Nothing And [Char].Trim <> "" Then
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, [Char])
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, [Char])
                                                             If LogFile Then Log("Char: " & [Char])
                                                         End If
                                                     End If
@@ -179,10 +179,10 @@ Partial Public Class frmImportFromEntity
                                                         If TypeOf DataRow.Item(intCol) Is Double Then
                                                             Number = CInt(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                             If Number = 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
                                                                 If LogFile Then Log("Number: " & Number.ToString())
                                                             ElseIf Number <> 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
                                                                 If LogFile Then Log("Number: " & Number.ToString())
                                                             End If
                                                         ElseIf TypeOf DataRow.Item(intCol) Is String Then
@@ -191,14 +191,14 @@ Partial Public Class frmImportFromEntity
                                                             If Not DataRow.Item(intCol).Trim() = "" Then
                                                                 Number = CInt(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                                 If Number <> 0 Then
-                                                                    CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
+                                                                    CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
                                                                     If LogFile Then Log("Number: " & Number.ToString())
                                                                 End If
                                                             End If
                                                         ElseIf Not DataRow.Item(intCol) = 0 Then
                                                             Number = CInt(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                             If Number <> 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Number)
                                                                 If LogFile Then Log("Number: " & Number.ToString())
                                                             End If
                                                         End If
@@ -217,24 +217,24 @@ Partial Public Class frmImportFromEntity
                                                         If TypeOf DataRow.Item(intCol) Is Double Then
                                                             Numeric = CDec(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                             If Numeric = 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
                                                                 If LogFile Then Log("Number: " & Numeric.ToString())
                                                             ElseIf Numeric <> 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
                                                                 If LogFile Then Log("Number: " & Numeric.ToString())
                                                             End If
                                                         ElseIf TypeOf DataRow.Item(intCol) Is String Then
                                                             If Not DataRow.Item(intCol).Trim() = "" Then
                                                                 Numeric = CDec(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                                 If Numeric <> 0 Then
-                                                                    CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
+                                                                    CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
                                                                     If LogFile Then Log("Number: " & Numeric.ToString())
                                                                 End If
                                                             End If
                                                         ElseIf Not DataRow.Item(intCol) = 0 Then
                                                             Numeric = CDec(Strings.StripNonNumeric(CStr(DataRow.Item(intCol))))
                                                             If Numeric <> 0 Then
-                                                                CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
+                                                                CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, Numeric)
                                                                 If LogFile Then Log("Number: " & Numeric.ToString())
                                                             End If
                                                         End If
@@ -256,7 +256,7 @@ Partial Public Class frmImportFromEntity
                                                         ' A date equal to Nothing (Date.MinValue, 1/1/0001
                                                         ' 00:00) is not written.
                                                         If DateTime <> Nothing And IsDate(DateTime) Then
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime)
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime)
                                                             If LogFile Then Log("AnnualEvent/Date: " & DateTime.ToString())
                                                         End If
                                                     End If
@@ -271,7 +271,7 @@ Partial Public Class frmImportFromEntity
                                                         Dim DateTime As Date
                                                         DateTime = CDate(DataRow.Item(intCol))
                                                         If DateTime <> Nothing And IsDate(DateTime) Then
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime)
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime)
                                                             If LogFile Then Log("DateTime: " & DateTime.ToString())
                                                         End If
                                                     End If
@@ -287,7 +287,7 @@ Partial Public Class frmImportFromEntity
                                                         If DateTime <> Nothing And IsDate(DateTime) Then
                                                             ' Only the time of day is stored. A cell of 3:45 PM
                                                             ' on any date stores 15:45:00.
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime.TimeOfDay)
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, DateTime.TimeOfDay)
                                                             If LogFile Then Log("Time: " & DateTime.ToString())
                                                         End If
                                                     End If
@@ -308,11 +308,11 @@ Partial Public Class frmImportFromEntity
                                                         ' not counted as an error.
                                                         If StrYesNo.ToUpper = "T" Or StrYesNo.ToUpper = "TRUE" Or StrYesNo.ToUpper = "Y" Or StrYesNo.ToUpper = "YES" Or StrYesNo = "1" Then
                                                             YesNo = True
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, YesNo)
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, YesNo)
                                                             If LogFile Then Log("YesNo: " & YesNo.ToString())
                                                         ElseIf StrYesNo.ToUpper = "F" Or StrYesNo.ToUpper = "FALSE" Or StrYesNo.ToUpper = "N" Or StrYesNo.ToUpper = "NO" Or StrYesNo = "0" Then
                                                             YesNo = False
-                                                            CType(CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, YesNo)
+                                                            CType(Classes.CustomSubEntity.GetFieldDescriptorByAlias(StrFieldName, gEntityManager), MutableEntityFieldDescriptor).SetValue(oCustomEntity, YesNo)
                                                             If LogFile Then Log("YesNo: " & YesNo.ToString())
                                                         End If
                                                     End If

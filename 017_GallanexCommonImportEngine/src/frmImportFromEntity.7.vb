@@ -57,7 +57,7 @@ Partial Public Class frmImportFromEntity
             Dim bs As New BindingSource
             ' The BindingSource wraps the entity list so that AddNew creates a record of the
             ' list's type.
-            Dim myEntites = CustomSubEntity.GetEntityList(gEntityManager, Nothing, Nothing)
+            Dim myEntites = Classes.CustomSubEntity.GetEntityList(gEntityManager, Nothing, Nothing)
             bs.DataSource = myEntites
 
             Me.r = Now
@@ -114,7 +114,7 @@ Partial Public Class frmImportFromEntity
                     ' key fields in the same order. A blank or malformed ID throws here, and
                     ' the outer Catch then ends the import for all remaining rows.
                     Dim id As New Guid(iCriteria(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
-                    mySubEntity = CustomSubEntity.GetCustomSubEntityByGuid(id, gEntityManager)
+                    mySubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(id, gEntityManager)
                 Else
                     mySubEntity = GetEntitybyCriteria(SubEntityFields, iCriteria, gEntityManager)
 
@@ -159,7 +159,7 @@ Partial Public Class frmImportFromEntity
 
                             For Index = 0 To ds.Tables(0).Columns.Count - 1
                                 If ds.Tables(0).Columns(Index).Caption.ToString = strImportField Then
-                                    myField = CustomSubEntity.GetFieldDescriptorByANYString(strFieldName, gEntityManager)
+                                    myField = Classes.CustomSubEntity.GetFieldDescriptorByANYString(strFieldName, gEntityManager)
 
 
                                     ' "Record Manager" is matched by name before the
@@ -191,13 +191,13 @@ Partial Public Class frmImportFromEntity
                                                             x = dr.Item(Index).ToString
 
                                                             If x.Trim <> vbNullString And x.Trim <> "" Then
-                                                                CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, x)
+                                                                Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, x)
                                                                 If LogFile Then Log("Char: " & x)
                                                             End If
 
 
                                                         Else
-                                                            CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, "")
+                                                            Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, "")
                                                         End If
                                                     Catch ex As Exception
                                                         _intErrors += 1
@@ -220,11 +220,11 @@ Partial Public Class frmImportFromEntity
                                                                 ' throw, and the Catch counts them as field errors.
                                                                 tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                 If tint = 0 Then
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
                                                                     If LogFile Then Log("Number: " & tint.ToString)
 
                                                                 ElseIf tint <> Nothing Then
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
                                                                     If LogFile Then Log("Number: " & tint.ToString)
                                                                 End If
                                                             ElseIf TypeOf dr.Item(Index) Is String Then
@@ -233,7 +233,7 @@ Partial Public Class frmImportFromEntity
                                                                 If Not dr.Item(Index).Trim = "" Then
                                                                     tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                     If tint <> Nothing Then
-                                                                        CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                        Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
                                                                         If LogFile Then Log("Number: " & tint.ToString)
                                                                     End If
                                                                 End If
@@ -243,7 +243,7 @@ Partial Public Class frmImportFromEntity
 
                                                                     tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                     If tint <> Nothing Then
-                                                                        CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                        Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
                                                                         If LogFile Then Log("Number: " & tint.ToString)
                                                                     End If
 
@@ -273,14 +273,14 @@ Partial Public Class frmImportFromEntity
                                                                 tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                 If tint = Nothing Then
 
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
 
 
                                                                     If LogFile Then Log("Number: " & tint.ToString)
 
 
                                                                 ElseIf tint <> Nothing Then
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
 
                                                                     If LogFile Then Log("Number: " & tint.ToString)
 
@@ -290,7 +290,7 @@ Partial Public Class frmImportFromEntity
                                                                     tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                     If tint <> Nothing Then
 
-                                                                        CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                        Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
 
                                                                         If LogFile Then Log("Number: " & tint.ToString)
 
@@ -300,7 +300,7 @@ Partial Public Class frmImportFromEntity
                                                                 If dr.Item(Index) <> 0 Then
                                                                     tint = Strings.StripNonNumeric(dr.Item(Index))
                                                                     If tint <> Nothing Then
-                                                                        CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
+                                                                        Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, tint)
 
                                                                         If LogFile Then Log("Number: " & tint.ToString)
 
@@ -325,7 +325,7 @@ Partial Public Class frmImportFromEntity
                                                                 ' Nothing for Date is 01/01/0001 00:00, so a cell
                                                                 ' holding that exact value is not written.
                                                                 If dateTime <> Nothing And IsDate(dateTime) Then
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, dateTime)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, dateTime)
                                                                     If LogFile Then Log("AnnualEvent/Date: " & dateTime.ToString)
                                                                 End If
                                                             Else
@@ -352,7 +352,7 @@ Partial Public Class frmImportFromEntity
                                                                 Dim d As Date = Nothing
                                                                 d = dr.Item(Index)
                                                                 If d <> Nothing And IsDate(d) Then
-                                                                    CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, d)
+                                                                    Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, d)
                                                                     If LogFile Then Log("DateTime: " & d.ToString)
 
 
@@ -379,7 +379,7 @@ Partial Public Class frmImportFromEntity
                                                             ' 2020-05-01 14:30 stores 14:30:00.
                                                             d = dr.Item(Index)
                                                             If d <> Nothing And IsDate(d) Then
-                                                                CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, d.TimeOfDay)
+                                                                Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, d.TimeOfDay)
                                                                 If LogFile Then Log("Time: " & d.ToString)
 
                                                             End If
@@ -403,11 +403,11 @@ Partial Public Class frmImportFromEntity
                                                             ' field unchanged and logs no error.
                                                             If strTrim.ToUpper = "T" Or strTrim.ToUpper = "TRUE" Or strTrim.ToUpper = "Y" Or strTrim.ToUpper = "YES" Or strTrim = "1" Then
                                                                 YesNo = True
-                                                                CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, YesNo)
+                                                                Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, YesNo)
                                                                 If LogFile Then Log("YesNo: " & YesNo.ToString)
                                                             ElseIf strTrim.ToUpper = "F" Or strTrim.ToUpper = "FALSE" Or strTrim.ToUpper = "N" Or strTrim.ToUpper = "NO" Or strTrim = "0" Then
                                                                 YesNo = False
-                                                                CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, YesNo)
+                                                                Classes.CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, gEntityManager).SetValue(mySubEntity, YesNo)
                                                                 If LogFile Then Log("YesNo: " & YesNo.ToString)
 
                                                             End If

@@ -347,5 +347,6 @@ Partial Public Class frmImportFromEntity
     Private gGroup As Act.Framework.Groups.Group
     Private gOpportunity As Act.Framework.Opportunities.Opportunity
     Private LogFile As Boolean
+    Private q, u, v, y, z As Date
 
 End Class

@@ -331,7 +331,7 @@ Partial Public Class frmImportNotes
 #End Region
 #End Region
 #Region " Wiz Finish Screen "
-    Private Sub wizMap_CancelButtonClick()
+    Private Sub wizMap_CancelButtonClick() Handles wizMap.CancelButtonClick
         CancelImport = True
     End Sub
 
@@ -339,7 +339,7 @@ Partial Public Class frmImportNotes
     ''' Copies the mapping grid into a standalone DataTable whose column names match the grid's
     ''' column names. The import routine then receives the sheet data and the mapping side by side.
     ''' </summary>
-    Private Sub WizardPage4_FinishButtonClick()
+    Private Sub WizardPage4_FinishButtonClick() Handles wizMap.FinishButtonClick
         Try
             Dim strTableName As String
             Dim intResult As Integer

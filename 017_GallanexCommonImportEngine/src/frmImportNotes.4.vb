@@ -535,7 +535,7 @@ Partial Public Class frmImportNotes
                 strTableName = gStrTableName
 
                 ' Get list of Act fields for custom table
-                Dim entityManager As CustomEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager _
+                Dim entityManager As CustomEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager _
                     (Me.gHostApplication.ActFramework, strTableName)
 
                 Dim t() = entityManager.GetCustomEntityFieldDescriptors

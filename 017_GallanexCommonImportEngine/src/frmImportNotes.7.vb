@@ -63,7 +63,7 @@ Partial Public Class frmImportNotes
             Dim src As New System.Windows.Forms.BindingSource
             ' AddNew on this binding source is what creates each sub-entity in the manager's list,
             ' so the source must be bound before the row loop.
-            Dim CustomSubentityList As CustomEntityList(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityList(cSubentityManager)
+            Dim CustomSubentityList As CustomEntityList(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityList(cSubentityManager, Nothing, Nothing)
             src.DataSource = CustomSubentityList
 
 

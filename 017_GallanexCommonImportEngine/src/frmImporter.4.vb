@@ -43,10 +43,10 @@ Partial Public Class frmImporter
 
       ' Items are ParentEntity values, so the saved map stores their text form from
       ' cboACTTableName.Text.
-      cboACTTableName.Items.Add(ParentEntity.Contacts)
-      cboACTTableName.Items.Add(ParentEntity.Companies)
-      cboACTTableName.Items.Add(ParentEntity.Groups)
-      cboACTTableName.Items.Add(ParentEntity.Opportunities)
+      cboACTTableName.Items.Add(GallanexEnumorators.ParentEntity.Contact)
+      cboACTTableName.Items.Add(GallanexEnumorators.ParentEntity.Company)
+      cboACTTableName.Items.Add(GallanexEnumorators.ParentEntity.Group)
+      cboACTTableName.Items.Add(GallanexEnumorators.ParentEntity.Opportunity)
 
 
       ' Columns are later looked up by these names, for example "Excel Fields" and "Table Fields",

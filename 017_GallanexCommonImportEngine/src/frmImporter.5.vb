@@ -15,6 +15,8 @@ Partial Public Class frmImporter
     Inherits System.Windows.Forms.Form
 
     Private timeStamp As DateTime
+    Private b, d, g, i, k, m As Date
+    Private StartTime, IntermediateStartTime, IntermediateEndTime, BgImportTime, BgImportTimeEnd, BgRowStartTime As Date
 
     Private Sub wizExcel_AfterPageDisplayed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles wizExcel.AfterPageDisplayed
         Try
@@ -123,7 +125,7 @@ Partial Public Class frmImporter
     ''' Only the first busy worker is cancelled, checked in the order contact, company, group,
     ''' opportunity. Each Finish starts at most one worker, so normally only one is busy.
     ''' </summary>
-    Private Sub wizMap_CancelButtonClick()
+    Private Sub wizMap_CancelButtonClick() Handles wizMap.CancelButtonClick
         If bgwContact.IsBusy Then
             bgwContact.CancelAsync()
         ElseIf bgwCompany.IsBusy Then
@@ -140,7 +142,7 @@ Partial Public Class frmImporter
     ''' record type, then starts that type's background import. Any failure is logged and the wizard
     ''' stays open.
     ''' </summary>
-    Private Sub WizardPage4_FinishButtonClick()
+    Private Sub WizardPage4_FinishButtonClick() Handles wizMap.FinishButtonClick
         Try
             Dim count As Integer
             Dim tableName As String

@@ -34,7 +34,7 @@ Partial Public Class frmImporter
             If LogFile = True Then Log("Table Name: " & gStrTableName)
             If LogFile = True Then Log("Populate the global field combo box")
             If LogFile = True Then Log("============================")
-            Dim manager As CustomEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, strEntityName)
+            Dim manager As CustomEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, strEntityName)
 
             gDgvCboField.Items.Clear()
             ' The blank first entry gives each row a "no field" choice.

@@ -306,7 +306,7 @@ Partial Public Class frmImporter
                 Dim mgrCustomEntity As CustomEntityManager(Of CustomSubEntityGallanex)
                 ' The field list comes from the custom entity named by gStrTableName. Only fields
                 ' with an alias are offered, plus the extra "Record Manager" choice.
-                mgrCustomEntity = CustomSubEntity.GetEntityManager(HostFramework, strEntityName)
+                mgrCustomEntity = Classes.CustomSubEntity.GetEntityManager(HostFramework, strEntityName)
                 gDgvCboField.Items.Clear()
 
                 For Each field As CustomEntityFieldDescriptor In mgrCustomEntity.GetCustomEntityFieldDescriptors()

@@ -54,7 +54,7 @@ Public Class frmParentChild
             Dim parentDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
             ' The parent list is loaded here only to size the progress bar; the worker loads it
             ' again.
-            parentDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, cboParentTable.Text)
+            parentDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, cboParentTable.Text)
             Dim parentEntMan As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
             parentEntMan = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(parentDescriptor)
             Dim parentList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
@@ -92,7 +92,7 @@ Public Class frmParentChild
 
     Private Sub cboParentTable_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboParentTable.SelectedIndexChanged
         Dim PEntityMan As CustomEntityManager(Of CustomSubEntityGallanex) = Nothing
-        PEntityMan = CustomSubEntity.GetEntityManager(HostFramework, cboParentTable.Text)
+        PEntityMan = Classes.CustomSubEntity.GetEntityManager(HostFramework, cboParentTable.Text)
         Me.cboParentKeyField.Items.Clear()
         For Each FieldDescrip As CustomEntityFieldDescriptor In PEntityMan.GetCustomEntityFieldDescriptors
             ' Only fields with an alias that are not read-only are offered as keys.
@@ -109,7 +109,7 @@ Public Class frmParentChild
 
     Private Sub cboChildTable_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboChildTable.SelectedIndexChanged
         Dim PEntityMan As CustomEntityManager(Of CustomSubEntityGallanex) = Nothing
-        PEntityMan = CustomSubEntity.GetEntityManager(HostFramework, cboChildTable.Text)
+        PEntityMan = Classes.CustomSubEntity.GetEntityManager(HostFramework, cboChildTable.Text)
         Me.cboChildKeyField.Items.Clear()
         For Each FieldDescrip As CustomEntityFieldDescriptor In PEntityMan.GetCustomEntityFieldDescriptors
             If FieldDescrip.Alias IsNot Nothing Then
@@ -135,9 +135,9 @@ Public Class frmParentChild
             Dim blnOverWrite As Boolean = True
             blnOverWrite = arguments.OverWrite
             Dim parentDescriptor As CustomEntityDescriptor = Nothing
-            parentDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, arguments.ParentTable)
+            parentDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, arguments.ParentTable)
             Dim childDescriptor As CustomEntityDescriptor = Nothing
-            childDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, arguments.ChildTable)
+            childDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, arguments.ChildTable)
             ' If either table cannot be resolved, no child is touched and the worker ends
             ' normally.
             If childDescriptor IsNot Nothing And parentDescriptor IsNot Nothing Then
@@ -149,12 +149,12 @@ Public Class frmParentChild
                 parentEntities = parentEntityManager.GetCustomEntities(Nothing, Nothing)
                 Dim childEntities As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
                 childEntities = childEntityManager.GetCustomEntities(Nothing, Nothing)
-                Dim parentField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(arguments.ParentField, parentEntityManager)
-                Dim childField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(arguments.ChildField, childEntityManager)
+                Dim parentField As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString(arguments.ParentField, parentEntityManager)
+                Dim childField As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString(arguments.ChildField, childEntityManager)
                 ' The child table must have fields that resolve from these two names, because both
                 ' are written for each match.
-                Dim ParentIDField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString("parententityid", childEntityManager)
-                Dim ParentNameField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString("parententityname", childEntityManager)
+                Dim ParentIDField As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString("parententityid", childEntityManager)
+                Dim ParentNameField As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString("parententityname", childEntityManager)
 
                 Dim i As Integer = 0
                 For Each aParent As CustomSubEntityGallanex In parentEntities
@@ -171,23 +171,23 @@ Public Class frmParentChild
                                 If blnOverWrite = True Then
                                     ' The parent ID is stored as a string, and the parent table
                                     ' name comes from the parent manager's entity.
-                                    CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).SetValue(aChild, aParent.ID.ToString)
-                                    CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).SetValue(aChild, parentEntityManager.ManagedEntity.Name)
+                                    Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).SetValue(aChild, aParent.ID.ToString)
+                                    Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).SetValue(aChild, parentEntityManager.ManagedEntity.Name)
                                     aChild.Update()
                                 Else
                                     Dim strtest As String
                                     Dim strtest2 As String
 
-                                    strtest = CType(CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).GetValue(aChild), String)
-                                    strtest2 = CType(CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).GetValue(aChild), String)
+                                    strtest = CType(Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).GetValue(aChild), String)
+                                    strtest2 = CType(Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).GetValue(aChild), String)
                                     ' A null field counts as empty. The link is written only when
                                     ' both fields are empty, so a child with just one of them
                                     ' filled is left alone.
                                     If strtest Is Nothing Then strtest = String.Empty
                                     If strtest2 Is Nothing Then strtest2 = String.Empty
                                     If strtest = String.Empty And strtest2 = String.Empty Then
-                                        CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).SetValue(aChild, aParent.ID.ToString)
-                                        CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).SetValue(aChild, parentEntityManager.ManagedEntity.Name)
+                                        Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentIDField.Name.ToString, childEntityManager).SetValue(aChild, aParent.ID.ToString)
+                                        Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentNameField.Name.ToString, childEntityManager).SetValue(aChild, parentEntityManager.ManagedEntity.Name)
                                         aChild.Update()
                                     End If
                                 End If

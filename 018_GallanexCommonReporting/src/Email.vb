@@ -22,7 +22,7 @@ Public Class Email
             Dim bPreview As Boolean = True
             Return SendEmailviaOutLook(sEmailAdress, ccList, sEmailBody, sEmailSubject, bCreateHistory, bReturnReceipt, bIsPrivate, sAttachments, bPreview)
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "SendEmailviaOutLook")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "SendEmailviaOutLook")
         End Try
         Return False
     End Function
@@ -47,11 +47,11 @@ Public Class Email
 
             ' Attachments are a comma-separated list with double-quote quoting, so a path
             ' containing a comma must be quoted.
-            For Each sAttachment As Object In Gallanex.Common.Utilities.Strings.SplitDelimitedLine(sAttachments, ",", """")
+            For Each sAttachment As Object In Global.Gallanex.Common.Utilities.Strings.SplitDelimitedLine(sAttachments, ",", """")
                 ' Paths that do not exist are skipped without error, and the message still goes
                 ' out.
-                If System.IO.File.Exists(CType(sAttachment, Gallanex.Common.Utilities.MySection).Section) = True Then
-                    omHi.Attachments.Add(CType(sAttachment, Gallanex.Common.Utilities.MySection).Section, , ,)
+                If System.IO.File.Exists(CType(sAttachment, Global.Gallanex.Common.Utilities.MySection).Section) = True Then
+                    omHi.Attachments.Add(CType(sAttachment, Global.Gallanex.Common.Utilities.MySection).Section, , ,)
                 End If
             Next
 
@@ -63,7 +63,7 @@ Public Class Email
 
             Return True
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "SendEmailviaOutLook: sEmailAddress")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "SendEmailviaOutLook: sEmailAddress")
         End Try
 
         Return False

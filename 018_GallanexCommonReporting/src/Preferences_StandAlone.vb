@@ -28,7 +28,7 @@ Public Class Preferences_StandAlone
 
     Dim oDataSetConfig As New System.Data.DataSet
     Dim oDataSetACTForms As New System.Data.DataSet
-    Dim logger As Gallanex.Common.Reporting.ReportLogFile = Nothing
+    Dim logger As Global.Gallanex.Common.Reporting.ReportLogFile = Nothing
 
     Public Property SharedPreferences() As Boolean
         Get
@@ -182,7 +182,7 @@ Public Class Preferences_StandAlone
     ''' </summary>
     Public Sub New(ByVal sAppDataFolder As String)
         Try
-            logger = New Gallanex.Common.Reporting.ReportLogFile("", True, False)
+            logger = New Global.Gallanex.Common.Reporting.ReportLogFile("", True, False)
 
             ' AppDataFolder is set first because every path below is built from it.
             AppDataFolder = sAppDataFolder
@@ -231,7 +231,7 @@ Public Class Preferences_StandAlone
             If GetValue("FormulaFieldNonActiveBackground") <> String.Empty Then FormulaFieldNonActiveBackground = System.Drawing.Color.FromArgb(GetValue("FormulaFieldNonActiveBackground"))
             If GetValue("FormulaResultsNonActiveBackground") <> String.Empty Then FormulaResultsNonActiveBackground = System.Drawing.Color.FromArgb(GetValue("FormulaResultsNonActiveBackground"))
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:New")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:New")
         End Try
 
     End Sub
@@ -291,7 +291,7 @@ Public Class Preferences_StandAlone
                 End If
             End If
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:GetValue")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:GetValue")
             Return Nothing
         End Try
 
@@ -323,7 +323,7 @@ Public Class Preferences_StandAlone
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
             Catch f As Exception
-                Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
+                Global.Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
                 Return Nothing
             End Try
             Return Nothing

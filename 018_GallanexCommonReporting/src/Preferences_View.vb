@@ -47,11 +47,11 @@ Public Class Preferences_View
         Set(ByVal sPreferenceFolder As String)
             _PreferenceFolder = sPreferenceFolder
             Try
-                If Not Gallanex.Common.Utilities.Computer.FolderExists(_PreferenceFolder) Then
+                If Not Global.Gallanex.Common.Utilities.Computer.FolderExists(_PreferenceFolder) Then
                     System.IO.Directory.CreateDirectory(_PreferenceFolder)
                 End If
             Catch ex As Exception
-                Gallanex.Common.Utilities.LogError.Write(ex, "set_PreferenceFolder")
+                Global.Gallanex.Common.Utilities.LogError.Write(ex, "set_PreferenceFolder")
             End Try
 
         End Set
@@ -151,7 +151,7 @@ Public Class Preferences_View
             End Try
 
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:New")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:New")
         End Try
 
     End Sub
@@ -280,7 +280,7 @@ Public Class Preferences_View
                 End If
             End If
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:GetValue")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:GetValue")
             Return Nothing
         End Try
 
@@ -315,7 +315,7 @@ Public Class Preferences_View
                 Dim iCounter As Integer
                 ' Polls every 100 ms and gives up after 51 checks, about 5.1 seconds, then writes
                 ' regardless.
-                While Gallanex.Common.Utilities.Computer.FileInUse(ConfigFilenameCurrentDatabase)
+                While Global.Gallanex.Common.Utilities.Computer.FileInUse(ConfigFilenameCurrentDatabase)
                     System.Threading.Thread.Sleep(100)
                     iCounter += 1
                     If iCounter > 50 Then Exit While
@@ -332,7 +332,7 @@ Public Class Preferences_View
             Try
                 oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
             Catch f As Exception
-                Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
+                Global.Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
                 Return Nothing
             End Try
             Return Nothing

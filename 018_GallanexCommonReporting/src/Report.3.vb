@@ -24,7 +24,7 @@ Partial Public Class Report
     ''' band and each later table becomes a DetailReportBand. Any exception is logged and
     ''' Nothing is returned, so callers must check for Nothing.
     ''' </summary>
-    Public Shared Function CreateAlert(CurrentConnectionString As String, ReportType As ExportOptions.ReportType, ScriptLanguage As DevExpress.XtraReports.ScriptLanguage, Landscape As Boolean, Style As ExportOptions.ReportStyle, TableInformation As String, CurrentDatabase As String, ReportNameandPath As String, Description As String, Author As String, Security As SecurityRoles, Category As String, CascadeStyle As Boolean, MultiColumnMode As DevExpress.XtraReports.UI.MultiColumnMode, MultiColumnLayout As ColumnLayout, MultiColumnCount As Integer, MultiColumnSpacing As Integer, MultiColumnWidth As Integer, ApplyOddEvenStyle As Boolean, footerColor As Color, dtColorRules As System.Data.DataTable) As XtraReportAlert
+    Public Shared Function CreateAlert(CurrentConnectionString As String, ReportType As ExportOptions.ReportType, ScriptLanguage As DevExpress.XtraReports.ScriptLanguage, Landscape As Boolean, Style As ExportOptions.ReportStyle, TableInformation As String, CurrentDatabase As String, ReportNameandPath As String, Description As String, Author As String, Security As Data.SecurityRoles, Category As String, CascadeStyle As Boolean, MultiColumnMode As DevExpress.XtraReports.UI.MultiColumnMode, MultiColumnLayout As ColumnLayout, MultiColumnCount As Integer, MultiColumnSpacing As Integer, MultiColumnWidth As Integer, ApplyOddEvenStyle As Boolean, footerColor As Color, dtColorRules As System.Data.DataTable) As XtraReportAlert
         Try
             Dim myReport As New XtraReportAlert
             myReport.ReportPath = ReportNameandPath
@@ -135,7 +135,7 @@ Partial Public Class Report
     ''' Follows the same steps as CreateAlert, in the same order, and returns Nothing after
     ''' logging on any exception.
     ''' </summary>
-    Public Shared Function CreateAiReport(CurrentConnectionString As String, ReportType As ExportOptions.ReportType, ScriptLanguage As DevExpress.XtraReports.ScriptLanguage, Landscape As Boolean, Style As ExportOptions.ReportStyle, TableInformation As String, CurrentDatabase As String, ReportNameandPath As String, Description As String, Author As String, Security As SecurityRoles, Category As String, CascadeStyle As Boolean, MultiColumnMode As DevExpress.XtraReports.UI.MultiColumnMode, MultiColumnLayout As ColumnLayout, MultiColumnCount As Integer, MultiColumnSpacing As Integer, MultiColumnWidth As Integer, ApplyOddEvenStyle As Boolean, footerColor As Color, dtColorRules As System.Data.DataTable) As XtraReportAlert
+    Public Shared Function CreateAiReport(CurrentConnectionString As String, ReportType As ExportOptions.ReportType, ScriptLanguage As DevExpress.XtraReports.ScriptLanguage, Landscape As Boolean, Style As ExportOptions.ReportStyle, TableInformation As String, CurrentDatabase As String, ReportNameandPath As String, Description As String, Author As String, Security As Data.SecurityRoles, Category As String, CascadeStyle As Boolean, MultiColumnMode As DevExpress.XtraReports.UI.MultiColumnMode, MultiColumnLayout As ColumnLayout, MultiColumnCount As Integer, MultiColumnSpacing As Integer, MultiColumnWidth As Integer, ApplyOddEvenStyle As Boolean, footerColor As Color, dtColorRules As System.Data.DataTable) As XtraReportAlert
         Try
             Dim myReport As New XtraReportAlert
             myReport.ReportPath = ReportNameandPath

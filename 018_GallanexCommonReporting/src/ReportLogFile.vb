@@ -82,7 +82,7 @@ Public Class ReportLogFile
             End If
             lrdr = Nothing
         Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "Write Logfile")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "Write Logfile")
         End Try
     End Sub
     <DebuggerStepThrough>

@@ -18,7 +18,7 @@ Partial Public Class Report
     ''' main header and rows, and child styles for nested bands. Names and properties are set
     ''' only inside the Basic and Colorfull cases.
     ''' </summary>
-    Public Shared Sub AlertInitStyles(ByVal Report As Global.Gallanex.Common.Reporting.Gallanex.ReportDesigner.XtraReportAlert, ByVal Style As Classes.ExportOptions.ReportStyle)
+    Public Shared Sub AlertInitStyles(ByVal Report As Global.Gallanex.Common.Reporting.Gallanex.ReportDesigner.XtraReportAlert, ByVal Style As ExportOptions.ReportStyle)
         ' Initialize report styles.
         Dim styleParentHeader As New XRControlStyle()
         Dim styleParentRow As New XRControlStyle()
@@ -31,7 +31,7 @@ Partial Public Class Report
         Dim styleChildEven As New XRControlStyle()
 
         Select Case Style
-            Case Classes.ExportOptions.ReportStyle.Basic
+            Case ExportOptions.ReportStyle.Basic
                 '=========================================
                 ' Parent bands styles.
                 ' Header style.
@@ -146,7 +146,7 @@ Partial Public Class Report
 
             ' The Colorfull styles set no Font, so text keeps the font the report or control
             ' already has.
-            Case Classes.ExportOptions.ReportStyle.Colorfull
+            Case ExportOptions.ReportStyle.Colorfull
                 '=========================================
                 ' Parent bands styles.
                 ' Header style.

@@ -32,10 +32,10 @@ Partial Class frmLogin
         Me.uiBtnOK = New Janus.Windows.EditControls.UIButton()
         Me.uiBtnCancel = New Janus.Windows.EditControls.UIButton()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.txtUser = New Gallanex.Common.Classes.CustomControls.TextBoxRounded()
-        Me.txtPassword = New Gallanex.Common.Classes.CustomControls.TextBoxRounded()
+        Me.txtUser = New Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded()
+        Me.txtPassword = New Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.txtDBName = New Gallanex.Common.Classes.CustomControls.TextBoxRounded()
+        Me.txtDBName = New Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded()
         Me.SuspendLayout()
         '
         'UsernameLabel
@@ -101,13 +101,13 @@ Partial Class frmLogin
         Me.txtUser.BorderSize = 1
         Me.txtUser.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txtUser.CornerDiameter = 4
-        Me.txtUser.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Text
+        Me.txtUser.DataType = Global.Gallanex.Common.Classes.CustomControls.DataTypes.Text
         Me.txtUser.DateValue = New Date(0L)
         Me.txtUser.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUser.FontColor = System.Drawing.Color.Black
         Me.txtUser.Fonts = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUser.hasPickList = False
-        Me.txtUser.ImpactBorderStyle = Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
+        Me.txtUser.ImpactBorderStyle = Global.Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
         Me.txtUser.isReadOnly = False
         Me.txtUser.LabelText = Nothing
         Me.txtUser.LabelWidth = 90
@@ -135,13 +135,13 @@ Partial Class frmLogin
         Me.txtPassword.BorderSize = 1
         Me.txtPassword.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txtPassword.CornerDiameter = 4
-        Me.txtPassword.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Text
+        Me.txtPassword.DataType = Global.Gallanex.Common.Classes.CustomControls.DataTypes.Text
         Me.txtPassword.DateValue = New Date(0L)
         Me.txtPassword.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPassword.FontColor = System.Drawing.Color.Black
         Me.txtPassword.Fonts = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPassword.hasPickList = False
-        Me.txtPassword.ImpactBorderStyle = Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
+        Me.txtPassword.ImpactBorderStyle = Global.Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
         Me.txtPassword.isReadOnly = False
         Me.txtPassword.LabelText = Nothing
         Me.txtPassword.LabelWidth = 90
@@ -181,14 +181,14 @@ Partial Class frmLogin
         Me.txtDBName.BorderSize = 1
         Me.txtDBName.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txtDBName.CornerDiameter = 4
-        Me.txtDBName.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Text
+        Me.txtDBName.DataType = Global.Gallanex.Common.Classes.CustomControls.DataTypes.Text
         Me.txtDBName.DateValue = New Date(0L)
         Me.txtDBName.Enabled = False
         Me.txtDBName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDBName.FontColor = System.Drawing.Color.Black
         Me.txtDBName.Fonts = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDBName.hasPickList = False
-        Me.txtDBName.ImpactBorderStyle = Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
+        Me.txtDBName.ImpactBorderStyle = Global.Gallanex.Common.Classes.CustomControls.ImpactBorderStyle.Border_ActiveFocus
         Me.txtDBName.isReadOnly = False
         Me.txtDBName.LabelText = Nothing
         Me.txtDBName.LabelWidth = 90
@@ -237,7 +237,7 @@ Partial Class frmLogin
     End Sub
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents txtDBName As Gallanex.Common.Classes.CustomControls.TextBoxRounded
-    Public WithEvents txtUser As Gallanex.Common.Classes.CustomControls.TextBoxRounded
-    Public WithEvents txtPassword As Gallanex.Common.Classes.CustomControls.TextBoxRounded
+    Friend WithEvents txtDBName As Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded
+    Public WithEvents txtUser As Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded
+    Public WithEvents txtPassword As Global.Gallanex.Common.Classes.CustomControls.TextBoxRounded
 End Class

@@ -165,12 +165,12 @@ Public Class frmLogin
 #End Region
 
 #Region "Persist Preference"
-    Private Function xxxxgetACTContactTable(ByVal PadFile As String, ByVal UserName As String, ByVal Password As String) As Data.DataTable
+    Private Function xxxxgetACTContactTable(ByVal PadFile As String, ByVal UserName As String, ByVal Password As String) As System.Data.DataTable
         Try
             ' setup connection string
             Dim tempConnectionString As String = "Provider=ACTOLEDB2.1;Data Source=" & PadFile & _
                 ";User ID=" & UserName & ";Password=" & Password & ";"
-            Dim dt As Data.DataTable = Nothing
+            Dim dt As System.Data.DataTable = Nothing
 
             ' obtain data table from ACT
             Dim adapt1 As OleDbDataAdapter

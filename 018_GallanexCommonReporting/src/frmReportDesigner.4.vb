@@ -475,7 +475,7 @@ Partial Public Class frmReportDesigner
         End Try
     End Sub
 
-    Public Sub DeleteReport()
+    Public Sub DeleteReport() Handles bbRemiderDelete.ItemClick
 
 
         Try
@@ -551,7 +551,7 @@ Partial Public Class frmReportDesigner
             If SaveOK Then
                 ' The sync copy is made only after the zip succeeds, and it overwrites any
                 ' existing sync file.
-                If Gallanex.Common.Utilities.Zip.ZipUtil.ZipFiles(CurrentWorkGroupPath & "\Gallanex\", BackupFileName, String.Empty) = False Then
+                If Global.Gallanex.Common.Utilities.Zip.ZipUtil.ZipFiles(CurrentWorkGroupPath & "\Gallanex\", BackupFileName, String.Empty) = False Then
                     MessageBox.Show("The backup and sync zip files have NOT been saved.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 Else
                     IO.File.Copy(BackupFileName, SyncFileName, True)

@@ -587,4 +587,19 @@ Partial Class frmReportDesigner
 
 #End Region
 
+    ''' <summary>
+    ''' Build Query: the query builder opens on the report's query; what is built there replaces
+    ''' the query and its layout, and shows in the SQL pane.
+    ''' </summary>
+    Private Sub btnQueryBuidler_Click(sender As Object, e As EventArgs) Handles btnQueryBuidler.Click
+        Try
+            Dim frm As New frmQueryBuilder(Report.CurrentConnectionString, QueryBuilder1.SQL, QueryBuilder1.LayoutSQL.ToString)
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                QueryBuilder1.SQL = frm.SQLQueryString
+                SyntaxEditorControl1.Text = frm.SQLQueryString
+            End If
+        Catch ex As Exception
+            LogError.Write(ex, "btnQueryBuidler_Click")
+        End Try
+    End Sub
 End Class

@@ -227,13 +227,13 @@ Partial Class frmReportDesigner
     Private _RepxFileName As String
     Private _QryxFileName As String
     Private _DashboardQueryString As String
-    Private CurrentUserSecurityRole As Gallanex.Common.Data.SecurityRoles
+    Private CurrentUserSecurityRole As Data.SecurityRoles
     ''' <summary>
     ''' Enum-typed fields such as ProductMode and AutomationType hold the member whose value is zero
     ''' until they are assigned. Boolean fields such as ShowDesignForm and QuickBooksMode start as
     ''' False.
     ''' </summary>
-    Private ProductMode As Gallanex.Common.Utilities.GallanexEnumorators.ProductMode
+    Private ProductMode As Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode
     Private ShowDesignForm As Boolean
     ''' <summary>
     ''' Typed as Object, so member calls on it are late-bound. A misspelled member or a wrong
@@ -247,8 +247,8 @@ Partial Class frmReportDesigner
     Private CurrentWorkGroupPath As String
     Private PadFile As String
 
-    Private PreferencesPrint As Gallanex.Common.DocEngine.PreferencesDataSet   'Used to retrieve default font properties for Printing
-    Private AutomationType As Gallanex.Common.Utilities.GallanexEnumorators.AutomationType
+    Private PreferencesPrint As Global.Gallanex.Common.DocEngine.PreferencesDataSet   'Used to retrieve default font properties for Printing
+    Private AutomationType As Global.Gallanex.Common.Utilities.GallanexEnumorators.AutomationType
     ''' <summary>
     ''' IComponentChangeService reports components being added, removed, renamed and changed on a
     ''' design surface. A handler attached to it stays attached until it is explicitly removed.
@@ -283,7 +283,7 @@ Partial Class frmReportDesigner
     ''' </summary>
     Private PermissionOptions As DevExpress.XtraPrinting.PdfPermissionsOptions        'new 1-28-19
     Private dsStartUpParameters As System.Data.DataSet   'new 1-28-19
-    Private EmailClient As GallanexGenericUtilities.ExportOptions.EmailClient
+    Private EmailClient As ExportOptions.EmailClient
 
     ''' <summary>
     ''' RaiseEvent on TextClicked does nothing when no handler is attached, so raising it needs no

@@ -2341,14 +2341,14 @@ Public Class Math
                 Dim ok As Boolean = False
                 Dim mefd As String = String.Empty
                 Try
-                    If ComponentModel.TypeDescriptor.GetProperties(uiChild)("MutableEntityFieldDescriptor") IsNot Nothing Then
+                    If System.ComponentModel.TypeDescriptor.GetProperties(uiChild)("MutableEntityFieldDescriptor") IsNot Nothing Then
                         If CObj(uiChild).MutableEntityFieldDescriptor IsNot Nothing Then
                             ok = True
                             mefd = CObj(uiChild).MutableEntityFieldDescriptor.DisplayName
                         End If
                     End If
 
-                    If ComponentModel.TypeDescriptor.GetProperties(uiChild)("FieldDescriptor") IsNot Nothing Then
+                    If System.ComponentModel.TypeDescriptor.GetProperties(uiChild)("FieldDescriptor") IsNot Nothing Then
                         If CObj(uiChild).FieldDescriptor IsNot Nothing Then
                             ok = True
                             mefd = CObj(uiChild).FieldDescriptor.DisplayName

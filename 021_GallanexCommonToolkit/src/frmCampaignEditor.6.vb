@@ -592,4 +592,74 @@ Partial Public Class frmCampaignEditor
 
 
     End Sub
+
+    Private Sub btnInsertFieldSubject_Click(sender As Object, e As EventArgs) Handles btnInsertFieldSubject.Click
+        InsertFieldSubjectLine()
+    End Sub
+
+    Private Sub btnInsertAttachment_Click(sender As Object, e As EventArgs) Handles btnInsertAttachment.Click
+        SelectAttachFile()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the e-mail body template chosen in cboTemplatesEmailBody in the HTML editor, merged
+    ''' against the current user's own contact record, then refreshes the template lists.
+    ''' </summary>
+    Private Sub btnEditBodyImg_Click(sender As Object, e As EventArgs) Handles btnEditBodyImg.Click
+        Try
+            If cboTemplatesEmailBody.SelectedItem Is Nothing Then Exit Sub
+            Dim template As Utilities.Objects.ObjectNamed = CType(CType(cboTemplatesEmailBody.SelectedItem, Janus.Windows.EditControls.UIComboBoxItem).Value, Utilities.Objects.ObjectNamed)
+            Dim templatePath As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\Contact\" & template.Name
+            Dim cContact As Act.Framework.Contacts.Contact = HostFramework.Contacts.GetMyRecord()
+            Gallanex.Common.DocEngine.MergeDocuments.DocumentOpenWithHTMLEditor(HostApplication, HostFramework, templatePath, cContact, "Contact", New Gallanex.Common.DocEngine.PreferencesDataSet(GallanexEnumorators.GetPreferencePath & "\" & GallanexEnumorators.GallanexSupportFolder & "\Gallanex.Common.DocEngine\"))
+            PopulateListtemplates()
+        Catch ex As Exception
+            LogError.Write(ex, "btnEditBodyImg_Click")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Copies a template file the user picks into the campaign templates folder
+    ''' (Workgroup\Gallanex\Toolkit\Contact\, where PopulateListtemplates reads them) and
+    ''' refreshes the template lists.
+    ''' </summary>
+    Private Sub uiBtnAddTemplate_Click(sender As Object, e As EventArgs) Handles uiBtnAddTemplate.Click
+        Try
+            Dim templateFolder As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\Contact\"
+            Using dialog As New OpenFileDialog
+                dialog.Title = "Select template"
+                dialog.DefaultExt = Me.TemplateExtensions.ToString
+                dialog.Filter = "Templates (*." & Me.TemplateExtensions.ToString & ")|*." & Me.TemplateExtensions.ToString & "|All Files|*.*"
+                If dialog.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                If Not IO.Directory.Exists(templateFolder) Then IO.Directory.CreateDirectory(templateFolder)
+                IO.File.Copy(dialog.FileName, templateFolder & IO.Path.GetFileName(dialog.FileName), True)
+            End Using
+            PopulateListtemplates()
+        Catch ex As Exception
+            LogError.Write(ex, "uiBtnAddTemplate_Click")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Makes a new, empty template under the name the user enters in the campaign templates
+    ''' folder and refreshes the template lists.
+    ''' </summary>
+    Private Sub uiBtnNew_Click(sender As Object, e As EventArgs) Handles uiBtnNew.Click
+        Try
+            Dim dialog As New frmDataEntryTextBox
+            dialog.label1.Text = "Enter new template name"
+            dialog.Text = "Template name"
+            If dialog.ShowDialog() <> Windows.Forms.DialogResult.OK OrElse dialog.TextBox1.Text.Trim = "" Then Exit Sub
+            Dim templateFolder As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\Contact\"
+            Dim templateNameAndPath As String = templateFolder & dialog.TextBox1.Text.Trim & "." & Me.TemplateExtensions.ToString
+            If IO.File.Exists(templateNameAndPath) Then
+                If MessageBox.Show(IO.Path.GetFileName(templateNameAndPath) & " already exists. Do you want to replace it?", "Confirm Save As", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) <> DialogResult.Yes Then Exit Sub
+            End If
+            If Not IO.Directory.Exists(templateFolder) Then IO.Directory.CreateDirectory(templateFolder)
+            IO.File.WriteAllText(templateNameAndPath, String.Empty)
+            PopulateListtemplates()
+        Catch ex As Exception
+            LogError.Write(ex, "uiBtnNew_Click")
+        End Try
+    End Sub
 End Class

@@ -453,7 +453,7 @@ Partial Public Class frmMathFunctionEdit
     ''' <summary>
     ''' Save errors are logged and not shown, and the form stays open.
     ''' </summary>
-    Private Sub uiBtnSave_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub uiBtnSave_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bbSave.ItemClick, bbsave2.ItemClick
         Try
             SaveChanges()
         Catch ex As Exception
@@ -465,7 +465,7 @@ Partial Public Class frmMathFunctionEdit
     ''' The form closes only when SaveChanges returns True; otherwise it stays open with the edits
     ''' intact. DialogResult is set before Close so a ShowDialog caller sees OK.
     ''' </summary>
-    Private Sub uiBtnSaveandClose_Click(sender As Object, e As EventArgs)
+    Private Sub uiBtnSaveandClose_Click(sender As Object, e As EventArgs) Handles bbSaveAndClose.ItemClick
         Try
             If SaveChanges() Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK

@@ -66,7 +66,5 @@ Partial Class frmDesignerMobile
     Friend WithEvents uiBtnAdd As System.Windows.Forms.Button
     Friend WithEvents uiBtnRemove As System.Windows.Forms.Button
     Friend WithEvents lblInvisibletotargetfocus As System.Windows.Forms.Label
-    Private Property Preferences As Gallanex.Common.Classes.Preferences_Impact
-    Private Property PreferencesEntity As Gallanex.Common.Classes.Preferences_View
-    Private Property AvailViewsDataTable As Gallanex.Common.Classes.ModuleOptions.AvailViewsDataTable
+    ' Preferences, PreferencesEntity and AvailViewsDataTable are declared in frmDesignerMobile.2.vb.
 End Class

@@ -15,14 +15,7 @@ Partial Public Class frmDesignerMobile
 
     Delegate Sub VirtualModeEventHandler(ByVal sender As frmDesignerMobile, ByVal mode As Boolean)
 
-    Private WithEvents Preferences As Gallanex.Common.Classes.Preferences_Impact
-    Private WithEvents PreferencesEntity As Gallanex.Common.Classes.Preferences_View
-
-    Private WithEvents GridEx As Janus.Windows.GridEX.GridEX
-    Private Property VirtualMode As Boolean
-
-    Public Property EntityName() As String
-    Friend Property EntityDataTable() As DataTable
+    ' Preferences, PreferencesEntity, GridEx, VirtualMode, EntityName and EntityDataTable are declared in frmDesignerMobile.2.vb.
 
 
     Private Sub uiBtnDuplicatePivots_Click(sender As Object, e As EventArgs) Handles uiBtnDuplicatePivots.Click

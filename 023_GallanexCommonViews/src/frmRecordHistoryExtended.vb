@@ -62,14 +62,14 @@ Public Class frmRecordHistoryExtended
     Private regarding As String
     Private cCompanyList As CompanyList
     Private cGroupList As GroupList
-    Private History As Histories.History
+    Private History As Act.Framework.Histories.History
     Private lAddingNew As Boolean = False
 
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As Act.Framework.Histories.HistoryType, ByVal cContactList As ContactList, ByVal cOpportunityList As OpportunityList, ByVal History As Histories.History)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As Act.Framework.Histories.HistoryType, ByVal cContactList As ContactList, ByVal cOpportunityList As OpportunityList, ByVal History As Act.Framework.Histories.History)
         Me.New(HostApplication, HostFramework, Preferences, HistoryType, cContactList, cOpportunityList, History, "")
     End Sub
 
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal cContactList As ContactList, ByVal cOpportunityList As OpportunityList, ByVal History As Histories.History, ByVal regarding As String)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal cContactList As ContactList, ByVal cOpportunityList As OpportunityList, ByVal History As Act.Framework.Histories.History, ByVal regarding As String)
 
         ' This call is required by the Windows Form Designer.
         Me.InitializeComponent()
@@ -136,7 +136,7 @@ Public Class frmRecordHistoryExtended
     ''' sDetails must not be Nothing, because StartsWith is called on it. Text that begins with
     ''' "{\rtf" is loaded as RTF, and anything else as plain text.
     ''' </summary>
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal History As Histories.History, ByVal sRegarding As String, sDetails As String)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal History As Act.Framework.Histories.History, ByVal sRegarding As String, sDetails As String)
 
         Me.New(HostApplication, HostFramework, Preferences, HistoryType, History)
         Me.regarding = sRegarding
@@ -158,7 +158,7 @@ Public Class frmRecordHistoryExtended
             cboDuration.SelectedIndex = 0
         End Try
     End Sub
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal History As Histories.History)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal Preferences As Preferences_Impact, ByVal HistoryType As HistoryType, ByVal History As Act.Framework.Histories.History)
 
         ' This call is required by the Windows Form Designer.
         Me.InitializeComponent()

@@ -566,7 +566,7 @@ Partial Public Class usrNavLookupRadius
     End Sub
 
 
-    Public Sub LookupChanged(sender As GridEX)
+    Public Sub LookupChanged(sender As Janus.Windows.GridEX.GridEX)
 
         ' Does nothing while the panel is hidden, so key or click events cannot open records in
         ' the background.

@@ -328,40 +328,4 @@ Partial Public Class usrAboutCalendar
 
 End Class
 
-''' <summary>
-''' Pairs a display string with any value for list controls. The class does not override ToString,
-''' so a ComboBox shows the type name unless its DisplayMember is set to "Text". Set ValueMember to
-''' "Value" to get the stored object from SelectedValue.
-''' </summary>
-Public Class TimeLineComboItem
-    Private mValue As Object
-    Private mText As String
-    ''' <summary>
-    ''' The arguments come in the order text first, then value. Both are stored as given, with no
-    ''' check for Nothing.
-    ''' </summary>
-    Sub New(ByVal text As String, ByVal itemValue As Object)
-        mText = text
-        mValue = itemValue
-    End Sub
-    '(Value As Object Properties)
-    Property Value() As Object
-        Get
-            Return mValue
-        End Get
-        Set(ByVal Value As Object)
-            ' The setter parameter has the same name as the property. Inside the setter, Value
-            ' means the incoming argument, not the property.
-            mValue = Value
-        End Set
-    End Property
-    '(Text As String Properties)
-    Property Text() As String
-        Get
-            Return mText
-        End Get
-        Set(ByVal Value As String)
-            mText = Value
-        End Set
-    End Property
-End Class
+' TimeLineComboItem, which followed here, is built once, from 025's frmDesignerCal.8.vb (the same class).

@@ -253,16 +253,13 @@ Partial Public Class UsrViewCalendar
 
 #Region "Properties"
 
-    Friend HostFramework As Act.Framework.ActFramework
+    ' HostFramework and AryActivityIDs are declared in UsrViewCalendar.3.vb, UiPanelManager1 in
+    ' UsrViewCalendar.designer.vb, uiPanelGridExTasks and Contacts in the .4 and .5 designer parts.
 
     Friend PreferencesCVP As Gallanex.Common.Classes.Preferences_Calendar
     Friend Preferences As Gallanex.Common.Classes.Preferences_Impact
 
-    Private AryActivityIDs As System.Collections.ArrayList
     Friend usrViewTaskList As Gallanex.Common.Views.UsrViewTaskList
-    Friend WithEvents UiPanelManager1 As Janus.Windows.UI.Dock.UIPanelManager
-    Friend WithEvents uiPanelGridExTasks As Janus.Windows.UI.Dock.UIPanel
-    Friend WithEvents Contacts As System.Data.DataTable
     Friend WithEvents Schedule1 As Janus.Windows.Schedule.Schedule
     Friend WithEvents ScheduleDayView As Janus.Windows.Schedule.Schedule
     Friend WithEvents Timeline As Gallanex.Common.Views.usrTimeLine

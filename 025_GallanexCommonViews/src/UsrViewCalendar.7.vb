@@ -1,5 +1,5 @@
 #Region " Imports "
-Imports ACT = Act.Framework
+' ACT below is the ACT! namespace (Act); its framework types are named Act.Framework.*.
 Imports Act.Framework.Activities 'new approach to Activities display
 Imports Act.Framework.Lookups
 Imports Act.Framework.MutableEntities
@@ -73,7 +73,7 @@ Partial Public Class UsrViewCalendar
             ' Contact, Google event and custom-record tags keep their default colours. Any other
             ' tag is cast to Activity; a tag of another type makes the cast throw, and the catch
             ' logs it without colouring.
-            If TypeOf e.Appointment.Tag Is ACT.Contacts.Contact Then
+            If TypeOf e.Appointment.Tag Is Act.Framework.Contacts.Contact Then
 
             ElseIf TypeOf e.Appointment.Tag Is Google.GData.Calendar.EventEntry Then
 
@@ -132,10 +132,10 @@ Partial Public Class UsrViewCalendar
                                                        ByVal sContactsDisplayOrder As String, _
                                                        ByVal FirstLineOnly As Boolean, _
                                                        ByVal HourFormat As Integer, _
-                                                       ByVal ActivityContactList As ACT.Contacts.ContactList, _
+                                                       ByVal ActivityContactList As Act.Framework.Contacts.ContactList, _
                                                        ByVal ActivityCompanyList As Act.Framework.Companies.CompanyList, _
                                                        ByVal ActivityGroupList As Act.Framework.Groups.GroupList, _
-                                                       ByVal ActivityOpportunityList As ACT.Opportunities.OpportunityList, _
+                                                       ByVal ActivityOpportunityList As Act.Framework.Opportunities.OpportunityList, _
                                                        ByVal ActivityProjectSubEntity As CustomSubEntityGallanex) As Object
         Try
 
@@ -210,7 +210,7 @@ Partial Public Class UsrViewCalendar
                                                        ByVal sContactsDisplay As String, _
                                                        ByVal sContactsDisplayOrder As String, _
                                                        ByVal HourFormat As Integer, _
-                                                       ByVal ActivityContactList As ACT.Contacts.ContactList, _
+                                                       ByVal ActivityContactList As Act.Framework.Contacts.ContactList, _
                                                        ByVal ActivityCompanyList As Act.Framework.Companies.CompanyList, _
                                                        ByVal ActivityGroupList As Act.Framework.Groups.GroupList, _
                                                        ByVal ActivityOpportunityList As Act.Framework.Opportunities.OpportunityList, _
@@ -282,7 +282,7 @@ Partial Public Class UsrViewCalendar
 
 #End Region
   
-    Friend Function GetMultipleContactNames(ByVal cActivity As ACT.Activities.Activity, ByVal sDividerCharacter As String, ByVal sContactsDisplayType As String, ByVal sContactsDisplayOrder As String) As String
+    Friend Function GetMultipleContactNames(ByVal cActivity As Act.Framework.Activities.Activity, ByVal sDividerCharacter As String, ByVal sContactsDisplayType As String, ByVal sContactsDisplayOrder As String) As String
         Try
             ' Exactly one contact uses the activity's own ScheduledWith text. Zero contacts builds
             ' an empty array, so only the divider is returned.
@@ -291,14 +291,14 @@ Partial Public Class UsrViewCalendar
 
                 Dim ContactNameArray(cActivity.ActivityContacts.Count - 1) As Guid
                 Dim i As Integer = 0
-                Dim current As ACT.Activities.ActivityContact
+                Dim current As Act.Framework.Activities.ActivityContact
                 For Each current In cActivity.ActivityContacts
                     ContactNameArray(i) = current.Key
                     i += 1
                 Next
-                Dim contactList As ACT.Contacts.ContactList = Nothing
+                Dim contactList As Act.Framework.Contacts.ContactList = Nothing
                 If sContactsDisplayType = "Contacts First Then Users" Or sContactsDisplayType = "Users First Then Contacts" Then
-                    Dim ContactFieldDescriptorUser As ACT.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY("ISUSER", HostFramework)
+                    Dim ContactFieldDescriptorUser As Act.Framework.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY("ISUSER", HostFramework)
                     Dim SortDirection As ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending
                     ' Ascending on ISUSER lists contacts before users; descending reverses this.
                     If sContactsDisplayType = "Contacts First Then Users" Then
@@ -315,7 +315,7 @@ Partial Public Class UsrViewCalendar
                     ' secondary sort key after the user flag.
                     ReDim Preserve ContactSortArray1(1)
 
-                    Dim ContactFieldDescriptor As ACT.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY(sContactsDisplayOrder, HostFramework)
+                    Dim ContactFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY(sContactsDisplayOrder, HostFramework)
 
                     If ContactFieldDescriptor Is Nothing Then
                         ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY("LASTNAME", HostFramework)
@@ -324,7 +324,7 @@ Partial Public Class UsrViewCalendar
                     (ContactFieldDescriptor, ComponentModel.ListSortDirection.Ascending)
                     contactList = HostFramework.Contacts.GetContactsByID(ContactSortArray1, ContactNameArray)
                 Else
-                    Dim ContactFieldDescriptor As ACT.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY(sContactsDisplayOrder, HostFramework)
+                    Dim ContactFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY(sContactsDisplayOrder, HostFramework)
                     If ContactFieldDescriptor Is Nothing Then
                         ' This fallback looks up "Last Name", while the other branch uses
                         ' "LASTNAME". If neither is found, the contacts come back unsorted.
@@ -340,7 +340,7 @@ Partial Public Class UsrViewCalendar
                     End If
                 End If
 
-                Dim ContactItem As ACT.Contacts.Contact
+                Dim ContactItem As Act.Framework.Contacts.Contact
                 For Each ContactItem In contactList
 
                     Dim value2 As String = String.Empty
@@ -353,13 +353,13 @@ Partial Public Class UsrViewCalendar
                             Case "Contacts First Then Users"
                                 value2 = ContactItem.FullName
                             Case "Contacts Only ( No users )"
-                                If ContactItem.ContactType = ACT.Contacts.ContactType.Contact Then
+                                If ContactItem.ContactType = Act.Framework.Contacts.ContactType.Contact Then
                                     value2 = ContactItem.FullName
                                 End If
                             Case "Users First Then Contacts"
                                 value2 = ContactItem.FullName
                             Case "Users Only ( No Contacts )"
-                                If ContactItem.ContactType = ACT.Contacts.ContactType.User Then
+                                If ContactItem.ContactType = Act.Framework.Contacts.ContactType.User Then
                                     value2 = ContactItem.FullName
                                 End If
                             Case Else
@@ -465,7 +465,7 @@ Partial Public Class UsrViewCalendar
         End Try
         Return Nothing
     End Function
-    Friend Function GetEventsForCalendar(ByRef cFieldDescrip As ACT.Contacts.ContactFieldDescriptor) As ACT.Contacts.ContactList
+    Friend Function GetEventsForCalendar(ByRef cFieldDescrip As Act.Framework.Contacts.ContactFieldDescriptor) As Act.Framework.Contacts.ContactList
         Try
             Dim BOMonth As DateTime = VisibleStartDate
             Dim EOMonth As DateTime = VisibleEndDate
@@ -479,7 +479,7 @@ Partial Public Class UsrViewCalendar
             {New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.StartGroup, 1, 0, columnToLookup, Act.Framework.Lookups.OperatorEnum.GreaterThan, BOMonth.ToString), _
             New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.EndGroup, 0, 1, columnToLookup, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, EOMonth.ToString)}
 
-            Dim lContactLookup As ACT.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(criteriaSet, True, True)
+            Dim lContactLookup As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(criteriaSet, True, True)
             Return lContactLookup.GetContacts(Nothing)
         Catch ex As Exception
             LogError.Write(ex, "GetEventsForCalendar ")
@@ -491,17 +491,17 @@ Partial Public Class UsrViewCalendar
     ''' The lAnnualEvent value is never read; passing it only selects this annual-event lookup
     ''' overload.
     ''' </summary>
-    Friend Function GetEventsForCalendar(ByRef cFieldDescrip As ACT.Contacts.ContactFieldDescriptor, ByVal lAnnualEvent As Boolean) As ACT.Contacts.ContactList
+    Friend Function GetEventsForCalendar(ByRef cFieldDescrip As Act.Framework.Contacts.ContactFieldDescriptor, ByVal lAnnualEvent As Boolean) As Act.Framework.Contacts.ContactList
         Try
             Dim BOMonth As DateTime = VisibleStartDate
             Dim EOMonth As DateTime = VisibleEndDate
 
-            Dim cFieldDescripArray() As ACT.Contacts.ContactFieldDescriptor
+            Dim cFieldDescripArray() As Act.Framework.Contacts.ContactFieldDescriptor
 
             ReDim cFieldDescripArray(0)
             cFieldDescripArray(0) = cFieldDescrip
 
-            Dim lAnnualEventLookup As ACT.Lookups.AnnualEventLookup = HostFramework.Lookups.LookupAnnualEvent(cFieldDescripArray, BOMonth, EOMonth)
+            Dim lAnnualEventLookup As Act.Framework.Lookups.AnnualEventLookup = HostFramework.Lookups.LookupAnnualEvent(cFieldDescripArray, BOMonth, EOMonth)
             Return lAnnualEventLookup.GetContacts(Nothing)
         Catch ex As Exception
             LogError.Write(ex, "GetEventsForCalendar:AnnualEvents")

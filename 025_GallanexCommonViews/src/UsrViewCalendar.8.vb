@@ -230,7 +230,7 @@ Partial Public Class UsrViewCalendar
         prevDate = Schedule1.Date
     End Sub
 
-    Private Sub Schedule1_AppointmentDropped()
+    Private Sub Schedule1_AppointmentDropped() Handles Schedule1.AppointmentDropped, ScheduleDayView.AppointmentDropped
         Schedule1.Date = prevDate
     End Sub
 

@@ -23,9 +23,7 @@ Partial Public Class UsrViewTaskList
 
 #Region "Global Properties"
 
-    Friend Property EntityManagerRelation As CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
-    Friend Property EntityManagerExtended As CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
-    Friend Property EntityManagerProject As CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
+    ' EntityManagerRelation, EntityManagerExtended and EntityManagerProject are declared in usrViewTaskList.2.vb.
 #End Region
 
 #Region "Attachments and Relations and Docs"

@@ -102,6 +102,13 @@ Partial Public Class UsrViewTaskList
         End If
     End Sub
 
+    ''' <summary>
+    ''' ACT!'s View > Refresh reloads the task list while it shows.
+    ''' </summary>
+    Private Sub ACTRefreshMenu_Click() Handles ACTRefreshMenu.Click
+        RefreshTaskList()
+    End Sub
+
     Private Sub RemoveHandlersForHost()
         If HostApplication IsNot Nothing Then
             RemoveHandler HostApplication.AfterLogon, AddressOf HostApplicationAfterLogon

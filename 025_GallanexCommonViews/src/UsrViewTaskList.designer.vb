@@ -96,6 +96,6 @@ Partial Public Class UsrViewTaskList
 
     Public Event MasterSwitchChanged As EventHandler
     Friend Shared dsGridEx As New DataSet
-    Private WithEvents docToPrint As PrintDocument
+    ' docToPrint is declared (and made) in usrViewTaskList.2.vb.
 
 End Class

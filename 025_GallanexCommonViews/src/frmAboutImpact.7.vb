@@ -9,6 +9,74 @@ Partial Public Class frmAboutImpact
     Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
 
 
+    ' Joined from frmAboutImpactAdmin: a double-click on a module, or its settings button, edits it.
+    Private Sub GridEXModules_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEXModules.DoubleClick
+        EditModule()
+    End Sub
+    Private Sub btnModuleSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnModuleSettings.Click
+        EditModule()
+    End Sub
+
+    ' Joined from 023's copy.
+    Private Sub UiChkbxCustomRenameViews_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UiChkbxCustomRenameViews.CheckedChanged
+        Try
+            pnlViewNames.Enabled = UiChkbxCustomRenameViews.Checked
+
+            If UiChkbxCustomRenameViews.Checked = False Then
+                ' RevertBack is fixed to True in this branch, so every IIf below takes its first
+                ' branch and restores the built-in label. If the "Connected Menus" command bar is
+                ' missing, the method returns before anything is renamed.
+                Dim RevertBack As Boolean = True
+
+                'if no attached
+                If HostApplication.Explorer.CommandBarCollection("Connected Menus") Is Nothing Then Return
+
+                '-----------------------------------------------------------------------
+                'FIRST Rename Tabs
+                '-----------------------------------------------------------------------
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameCONTACTMenuAndView(Preferences.GetValue("ACT.Entity.Contact.Text"), HostApplication, True)
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameGROUPMenuAndView(Preferences.GetValue("ACT.Entity.Group.Text"), Preferences.GetValue("ACT.Entity.Group.Text"), HostApplication, RevertBack)
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameCOMPANYMenuAndView(Preferences.GetValue("ACT.Entity.Company.Text"), Preferences.GetValue("ACT.Entity.Company.Text"), HostApplication, RevertBack)
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameOPPORTUNITYMenuAndView(Preferences.GetValue("ACT.Entity.Opportunity.Text"), HostApplication, RevertBack)
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameTASKMenuAndView(Preferences.GetValue("ACT.Entity.Task.Text"), HostApplication, RevertBack)
+
+                'rename the navigation bar
+                Dim oratstudio As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("ultraExplorerBar1", HostApplication)
+
+                ' FindControl can return Nothing. The navigation bar is then left as it is, but
+                ' the tab renames below still run. oratstudio is late-bound, so Groups, Exists and
+                ' Text are resolved at run time.
+                If oratstudio Is Nothing = False Then
+                    ' IIf evaluates both branches, so Preferences.GetValue runs even when
+                    ' reverting. An exception from it lands in the Catch and skips every rename
+                    ' after that point.
+                    If oratstudio.Groups.Exists("Contacts") = True Then oratstudio.Groups("Contacts").Text = IIf(RevertBack = True, "Contacts", Preferences.GetValue("ACT.Entity.Contact.Text"))
+                    ' List groups get " List" added to the custom name. For example, a contact
+                    ' text of "Client" gives "Client List".
+                    If oratstudio.Groups.Exists("ContactList") = True Then oratstudio.Groups("ContactList").Text = IIf(RevertBack = True, "Contact List", Preferences.GetValue("ACT.Entity.Contact.Text") & " List")
+                    If oratstudio.Groups.Exists("Companies") = True Then oratstudio.Groups("Companies").Text = IIf(RevertBack = True, "Companies", Preferences.GetValue("ACT.Entity.Company.Text"))
+                    If oratstudio.Groups.Exists("CompaniesList") = True Then oratstudio.Groups("CompaniesList").Text = IIf(RevertBack = True, "Company List", Preferences.GetValue("ACT.Entity.Company.Text") & " List")
+                    If oratstudio.Groups.Exists("Groups") = True Then oratstudio.Groups("Groups").Text = IIf(RevertBack = True, "Groups", Preferences.GetValue("ACT.Entity.Group.Text"))
+                    If oratstudio.Groups.Exists("GroupsList") = True Then oratstudio.Groups("GroupsList").Text = IIf(RevertBack = True, "Group List", Preferences.GetValue("ACT.Entity.Group.Text") & " List")
+                    If oratstudio.Groups.Exists("Opportunities") = True Then oratstudio.Groups("Opportunities").Text = IIf(RevertBack = True, "Opportunities", Preferences.GetValue("ACT.Entity.Opportunity.Text"))
+                    If oratstudio.Groups.Exists("OpportunitiesList") = True Then oratstudio.Groups("OpportunitiesList").Text = IIf(RevertBack = True, "Opportunity List", Preferences.GetValue("ACT.Entity.Opportunity.Text") & " List")
+                    If oratstudio.Groups.Exists("TaskList") = True Then oratstudio.Groups("TaskList").Text = IIf(RevertBack = True, "Task List", Preferences.GetValue("ACT.Entity.Task.Text") & " List")
+                End If
+
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameTABS("opportunityTab", "Opportunities", Preferences.GetValue("ACT.Entity.Opportunity.Text"), HostApplication, RevertBack)
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameTABS("activitiesTab", "Activities", Preferences.GetValue("ACT.Entity.Task.Text"), HostApplication, RevertBack)
+                ' The shared tab joins both names with a slash, e.g. "Groups/Companies" by
+                ' default, or "Team/Account" for custom group and company texts.
+                Gallanex.Common.Classes.ACTAPPFunctions.RenameTABS("groupsTab", "Groups/Companies", Preferences.GetValue("ACT.Entity.Group.Text") & "/" & Preferences.GetValue("ACT.Entity.Company.Text"), HostApplication, RevertBack)
+            End If
+
+        Catch ex As Exception
+            ' Steps run in order with no rollback. A failure partway leaves some menus and tabs
+            ' reverted and the rest still custom.
+            Utilities.LogError.Write(ex, "RenameMenus")
+        End Try
+    End Sub
+
     Private Sub EditModule()
         Try
             Dim dlg As New frmAboutImpactEditModule

@@ -73,7 +73,7 @@ Public Class frmAboutImpactCalendarOptions
             strFields = drEntity.Item("CalendarDescription").ToString().Split(";")
 
             'get entity manager
-            Dim emManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, EntityName)
+            Dim emManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, EntityName)
 
             'vars
             Dim obj As Object

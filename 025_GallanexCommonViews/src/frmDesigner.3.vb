@@ -516,4 +516,37 @@ Partial Public Class frmDesigner
     End Sub
 
 
+    ''' <summary>
+    ''' Joined from frmDesignerMobile: the pivot's options follow "show pivot"; the pivot needs the
+    ''' whole data table, so the virtual mode switches (its Shared event tells the open views first).
+    ''' </summary>
+    Private Sub chkShowPivot_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkShowPivot.CheckedChanged
+        Try
+            Me.pnlPivotLayouts.Enabled = chkShowPivot.Checked
+            Me.chkPivotShowCaption.Enabled = chkShowPivot.Checked
+            Me.chkPivotShowToolbar.Enabled = chkShowPivot.Checked
+
+            RaiseEvent VirtualModeSwitchEvent(Me, Not VirtualMode)
+            VirtualMode = Not VirtualMode
+
+            ChartControl1.DataSource = EntityDataTable
+            PivotControl1.DataSource = EntityDataTable
+        Catch ex As Exception
+            Gallanex.Common.Utilities.LogError.Write(ex, "chkShowPivot_CheckedChanged")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The chart's options follow "show chart", as the pivot's follow "show pivot".
+    ''' </summary>
+    Private Sub chkShowChart_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkShowChart.CheckedChanged
+        Try
+            Me.pnlChartLayouts.Enabled = chkShowChart.Checked
+            Me.chkChartShowCaption.Enabled = chkShowChart.Checked
+            Me.chkChartShowToolbar.Enabled = chkShowChart.Checked
+        Catch ex As Exception
+            Gallanex.Common.Utilities.LogError.Write(ex, "chkShowChart_CheckedChanged")
+        End Try
+    End Sub
+
 End Class

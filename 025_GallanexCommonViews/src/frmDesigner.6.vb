@@ -542,4 +542,296 @@ Partial Public Class frmDesigner
     End Sub
 #End Region
 
+    ' Joined from 023's copy of frmDesigner: the dirty flag, and loading a colour rule and a column set.
+    ''' <summary>
+    ''' Setting the flag also enables or disables Save, so the button shows whether edits are
+    ''' unsaved.
+    ''' </summary>
+    Friend Property IsDirty() As Boolean
+        Get
+            Return _isDirty
+        End Get
+        Set(ByVal Value As Boolean)
+            _isDirty = Value
+            uiBtnSave.Enabled = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Fills the editor controls from a colour rule and makes it the current rule.
+    ''' </summary>
+    Private Sub LoadColorRule(ByVal cColorRule As GridExFunctions.myGridEXFormatCondition)
+        Try
+
+            ' Handlers are removed while controls are filled, so setting them from the rule does
+            ' not count as a user edit. They are added back at the end.
+            ColorRemovehandlers()
+
+            pnlColorandFont.Enabled = True
+            pnlColorCondition.Enabled = True
+            pnlColorRuleName.Enabled = True
+
+            If cColorRule Is Nothing = False Then
+
+                txtNameColor.Text = cColorRule.Key
+
+                If cColorRule.Column Is Nothing Then
+                    cmbFieldsColor.SelectedIndex = -1
+                Else
+                    For Each objCombo As ObjectNamed In cmbFieldsColor.Items
+                        ' Fields are matched by reference to the same GridEXColumn instance, not
+                        ' by name.
+                        If objCombo.Value Is cColorRule.Column Then
+                            cmbFieldsColor.SelectedItem = [objCombo]
+                        End If
+                    Next
+                End If
+
+                ' A rule with no target column colours all columns. The column picker is disabled
+                ' to match.
+                If cColorRule.TargetColumn Is Nothing Then
+                    cmbFieldsSelectColor.SelectedIndex = -1
+                    chkColumnsAllColor.CheckState = CheckState.Checked
+                    cmbFieldsSelectColor.Enabled = False
+                Else
+                    cmbFieldsSelectColor.SelectedValue = cColorRule.TargetColumn
+                    chkColumnsAllColor.CheckState = CheckState.Unchecked
+                    cmbFieldsSelectColor.Enabled = True
+                End If
+
+                cmbCondition.SelectedItem = cColorRule.ConditionOperator
+
+                Dim indexGradient As Object
+                Dim Item As String
+                For Each indexGradient In cmbItemBkgStyleColor.Items
+                    Item = ""
+                Next
+
+                cmbItemBkgStyleColor.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
+
+                cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
+
+                txtValue1Color.Text = CStr(cColorRule.Value1)
+                TxtValue2Color.Text = CStr(cColorRule.Value2)
+
+                ' Between and NotBetween need a second value. The first box is narrowed from 208
+                ' to 84 so both fit, and twoValues tells SaveColorRule to parse Value2.
+                Select Case cColorRule.ConditionOperator
+                    Case Janus.Windows.GridEX.ConditionOperator.Between, Janus.Windows.GridEX.ConditionOperator.NotBetween
+                        TxtValue2Color.Visible = True
+                        txtValue1Color.Width = 84
+                        twoValues = True
+
+                    Case Else
+                        TxtValue2Color.Visible = False
+                        txtValue1Color.Width = 208
+                        twoValues = False
+                End Select
+
+                SetColorToLabel(lblTextColorColor, cColorRule.FormatStyle.ForeColor)
+                SetColorToLabel(lblBkgColor1Color, cColorRule.FormatStyle.BackColor)
+                SetColorToLabel(lblBkgColor2Color, cColorRule.FormatStyle.BackColorGradient)
+
+                ' Only one style is shown on the preview label, in the order bold, italic,
+                ' strikeout, underline.
+                If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
+                    lblRowsFontColor.Font = New Font(cColorRule.FormatStyle.Font.Name,
+                                                     cColorRule.FormatStyle.Font.Size,
+                                                     FontStyle.Bold)
+                ElseIf cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
+                    lblRowsFontColor.Font = New Font(cColorRule.FormatStyle.Font.Name,
+                                                     cColorRule.FormatStyle.Font.Size,
+                                                     FontStyle.Italic)
+                ElseIf cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
+                    lblRowsFontColor.Font = New Font(cColorRule.FormatStyle.Font.Name,
+                                                     cColorRule.FormatStyle.Font.Size,
+                                                     FontStyle.Strikeout)
+                ElseIf cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
+                    lblRowsFontColor.Font = New Font(cColorRule.FormatStyle.Font.Name,
+                                                     cColorRule.FormatStyle.Font.Size,
+                                                     FontStyle.Underline)
+                Else
+                    lblRowsFontColor.Font = New Font(cColorRule.FormatStyle.Font.Name,
+                                                     cColorRule.FormatStyle.Font.Size,
+                                                     FontStyle.Regular)
+                End If
+
+                ' A 9-point font shows as "9 pt. " followed by the font name.
+                lblRowsFontColor.Text = cColorRule.FormatStyle.Font.Size.ToString() & " pt. " &
+                                        cColorRule.FormatStyle.Font.Name
+
+                ' Conditions
+                Select Case cColorRule.FilterType
+                    ' Date rules show FilterDateTo and clear both value boxes.
+                    Case "DATE"
+                        SetRuleConditionOptions(1)
+                        radDateRangeColor.Checked = True
+                        txtDateToColor.Text = CStr(cColorRule.FilterDateTo)
+                        txtValue1Color.Text = ""
+                        TxtValue2Color.Text = ""
+                    ' Boolean rules store the chosen text in both values, so both boxes show
+                    ' Value1.
+                    Case "BOOLEAN"
+                        SetRuleConditionOptions(2)
+                        EnableConditions("BOOLEAN")
+                        txtDateToColor.Text = ""
+                        txtValue1Color.Text = CStr(cColorRule.Value1)
+                        TxtValue2Color.Text = CStr(cColorRule.Value1)
+                    Case Else
+                        SetRuleConditionOptions(2)
+                        radValue.Checked = True
+                        txtDateToColor.Text = ""
+                        txtValue1Color.Text = CStr(cColorRule.Value1)
+                        TxtValue2Color.Text = CStr(cColorRule.Value2)
+                End Select
+
+                ' Date and value rules both use the string condition controls. Only boolean rules
+                ' use the boolean list.
+                If cColorRule.FilterType.ToUpper() = "BOOLEAN" Then
+                    EnableConditions("BOOLEAN")
+                Else
+                    EnableConditions("STRING")
+                End If
+
+                ' set to read
+                _CurrentColorRule = cColorRule
+
+                ' If no field matched, the first field is selected so the editor has a column to
+                ' show and save.
+                If cmbFieldsColor.SelectedIndex < 0 Then cmbFieldsColor.SelectedIndex = 0
+
+            End If
+
+            ColorAddhandlers()
+
+        Catch ex As Exception
+            LogError.Write(ex, "LoadColorRule")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Applies the column set selected in lstColumnSets to GridEx and remembers it as the current
+    ''' layout for this entity and view. It then refreshes the table selection, lists and grid
+    ''' properties.
+    ''' </summary>
+    Private Sub LoadGridExLayout()
+        Try
+
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+
+            Dim FolderName As String = String.Empty
+
+            ' Shared preferences read layouts from the shared folder. Otherwise each entity uses
+            ' its own local folder.
+            If Preferences.SharedPreferences Then
+                FolderName = PreferencesEntity.PreferenceFolderShared
+            Else
+                FolderName = Preferences.PreferenceFolderLocal(EntityName)
+            End If
+
+            ' The layout file path is the preference folder, a backslash, the selected set's value
+            ' and ".layout". A set named "Default" reads "<folder>\Default.layout".
+            Dim myConfigFile As String = FolderName & "\" & lstColumnSets.SelectedItem.value.ToString() & ".layout"
+
+            If IO.File.Exists(myConfigFile) Then
+                Dim LoadColor As Boolean = False
+
+                ' Colour rules are loaded with the layout only for the contact, company, group
+                ' list and opportunity views. All other views load columns without colours.
+                Select Case HostApplication.CurrentViewName
+                    Case "Act.UI.IContactListView", "Act.UI.ICompanyListView", "Act.UI.IGroupListView", "Act.UI.IOpportunityView"
+                        LoadColor = True
+
+                    Case Else
+                        LoadColor = False
+
+                End Select
+
+                GridExFunctions.GridExLoadLayouts(myConfigFile,
+                                                    String.Empty,
+                                                    GridEx,
+                                                    HostFramework,
+                                                    Nothing,
+                                                    HostTableName,
+                                                    EntityManager,
+                                                    VirtualMode,
+                                                    LoadColor)
+
+            Else
+                ' A missing file only warns. The selection below is still stored as the current
+                ' layout.
+                MessageBox.Show("File is missing:" & vbCrLf & vbCrLf & myConfigFile, "Impact", MessageBoxButtons.OK,
+                                MessageBoxIcon.Warning)
+
+            End If
+
+            ' Each view mode keeps its own remembered layout name. List, TimelineList and any
+            ' other mode share the "ListView" key.
+            Select Case EntityViewMode
+                Case GallanexEnumorators.EntityViewMode.Page
+                    Select Case EntityTabMode
+                        Case GallanexEnumorators.EntityTabMode.CompanyView
+                            Preferences.CurrentGridExLayoutFileName(Me.EntityName, "CompanyView") =
+                                lstColumnSets.SelectedItem.value.ToString()
+                        Case GallanexEnumorators.EntityTabMode.ContactsView
+                            Preferences.CurrentGridExLayoutFileName(Me.EntityName, "ContactView") =
+                                lstColumnSets.SelectedItem.value.ToString()
+                        Case GallanexEnumorators.EntityTabMode.GroupsView
+                            Preferences.CurrentGridExLayoutFileName(Me.EntityName, "GroupsView") =
+                                lstColumnSets.SelectedItem.value.ToString()
+                        Case GallanexEnumorators.EntityTabMode.OpportunitiesView
+                            Preferences.CurrentGridExLayoutFileName(Me.EntityName, "OpportunitiesView") =
+                                lstColumnSets.SelectedItem.value.ToString()
+                        ' Tab modes not listed are stored under the "GroupsView" key.
+                        Case Else
+                            Preferences.CurrentGridExLayoutFileName(Me.EntityName, "GroupsView") =
+                                lstColumnSets.SelectedItem.value.ToString()
+                    End Select
+
+                Case GallanexEnumorators.EntityViewMode.Component
+                    Preferences.CurrentGridExLayoutFileName(Me.EntityName, "Component") =
+                        lstColumnSets.SelectedItem.value.ToString()
+                Case GallanexEnumorators.EntityViewMode.List
+                    Preferences.CurrentGridExLayoutFileName(Me.EntityName, "ListView") =
+                        lstColumnSets.SelectedItem.value.ToString()
+                Case GallanexEnumorators.EntityViewMode.TimelineList
+                    Preferences.CurrentGridExLayoutFileName(Me.EntityName, "ListView") =
+                        lstColumnSets.SelectedItem.value.ToString()
+                Case Else
+                    Preferences.CurrentGridExLayoutFileName(Me.EntityName, "ListView") =
+                        lstColumnSets.SelectedItem.value.ToString()
+            End Select
+
+            UpdateTableSelection()
+
+            PopulateListsSQL()
+
+            ' With a single set left, the delete button is disabled, so the last set cannot be
+            ' deleted from here.
+            If lstColumnSets.Items.Count = 1 Then
+                uiBtnDeleteColumnSet.Enabled = False
+            Else
+                uiBtnDeleteColumnSet.Enabled = True
+            End If
+
+            ReadGridProperties()
+
+        Catch ex As Exception
+            LogError.Write(ex, "lstColumnSets_SelectedIndexChanged")
+        End Try
+    End Sub
+
+    ' Joined from frmDesignerMobile (PopulateColumSets attaches it).
+    Private Sub lstColumnSets_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            'Save the current search criteria 
+            SaveSelectedFields()
+
+            LoadGridExLayout()
+
+        Catch ex As Exception
+            LogError.Write(ex, "lstColumnSets_SelectedIndexChanged")
+        End Try
+    End Sub
+
 End Class

@@ -220,7 +220,7 @@ Partial Public Class frmDesigner
 
     End Sub
 
-    Private Sub uiBtnEditField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnEditFields.Click
+    Private Sub uiBtnEditField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnEditFields.Click, GridEX_Fields.DoubleClick
 
         ModifyField()
 

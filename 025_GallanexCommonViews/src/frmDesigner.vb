@@ -56,6 +56,7 @@ Partial Public Class frmDesigner
     ''' added to it is reached from every open designer and stays referenced until it is removed
     ''' with RemoveHandler.
     ''' </summary>
+    Delegate Sub VirtualModeEventHandler(ByVal sender As frmDesigner, ByVal mode As Boolean)
     Private Shared Event VirtualModeSwitchEvent As VirtualModeEventHandler
 
     Private _VirtualMode As Boolean

@@ -874,4 +874,197 @@ Public Class frmRecordHistory
         End Try
 
     End Sub
+    ' Joined from 023's copy: the handlers that New and UiBtnPlay_Click attach with AddHandler.
+   Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+      Dim diffTimespan As TimeSpan
+      Dim newColor As System.Drawing.Color
+      Dim TimeRounded As Double
+      Try
+
+         diffTimespan = Date.Now.Subtract(StartTime)
+         RunningTotalSpan = TotalTimeSpan.Add(diffTimespan)
+         ' Uses the Hours component, not TotalHours, so a total of 24 hours or more shows only the
+         ' hours past whole days, e.g. 25 h shows "01:00:00".
+         cboDuration.Text = CType(RunningTotalSpan.Hours, String).PadLeft(2, "0"c) + ":" + CType(RunningTotalSpan.Minutes, String).PadLeft(2, "0"c) + ":" + CType(RunningTotalSpan.Seconds, String).PadLeft(2, "0"c)
+
+         If numRoundTime <> 0 Then
+            TimeRounded = RunningTotalSpan.TotalMinutes
+            ' Rounds up to the next multiple of numRoundTime minutes, e.g. 37.2 min with
+            ' numRoundTime 15 gives Ceiling(2.48) * 15 = 45 min. With numRoundTime 0 no rounding
+            ' is done, and the display below still rounds up to whole minutes, e.g. 37.2 becomes
+            ' "38 Min".
+            TimeRounded = Math.Ceiling(TimeRounded / numRoundTime) * numRoundTime
+            RunningTotalSpanRounded = New TimeSpan(0, 0, TimeRounded, 0, 0)
+         Else
+            RunningTotalSpanRounded = RunningTotalSpan
+         End If
+
+         cboDurationValue.Text = Math.Ceiling(RunningTotalSpanRounded.TotalMinutes).ToString & " Min"
+
+         cboDuration.SelectedItem = cboDuration.Text
+
+         'test for 1/2 second
+         Select Case diffTimespan.Milliseconds
+            Case Is < 500
+               cboDuration.BackColor = Color.White
+            Case Else
+               cboDuration.BackColor = Color.WhiteSmoke
+         End Select
+
+         ' Thresholds are tested in order 1, 2, 3, so the last one reached wins, and a threshold
+         ' of 0 is skipped. For example, with 30, 60 and 90, a total of 65 min gives Thres2Color.
+         ' They use the unrounded total.
+         newColor = DefaultBackColor
+
+         If numThres1 <> 0 Then
+            If numThres1 <= RunningTotalSpan.TotalMinutes Then
+               newColor = Thres1Color
+            End If
+         End If
+
+         If numThres2 <> 0 Then
+            If numThres2 <= RunningTotalSpan.TotalMinutes Then
+               newColor = Thres2Color
+            End If
+         End If
+
+         If numThres3 <> 0 Then
+            If numThres3 <= RunningTotalSpan.TotalMinutes Then
+               newColor = Thres3Color
+            End If
+         End If
+
+         ' Compares ARGB values so the form is not repainted on every tick when the colour is
+         ' unchanged.
+         If newColor.ToArgb <> Me.BackColor.ToArgb Then    'Only set backcolor if change
+            Me.BackColor = newColor
+         End If
+      Catch ex As Exception
+      End Try
+
+
+   End Sub
+
+   ''' <summary>
+   ''' Adjustments change the banked TotalTimeSpan, not StartTime, so the running clock keeps
+   ''' counting on top of the adjusted value.
+   ''' </summary>
+   Private Sub cboDuration_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+      Dim newTimeSpan As TimeSpan
+      Dim SelectedText As String = cboDuration.Text
+
+      ' Case labels must match the strings added in SetTimerPopupItems exactly. The blank
+      ' separator item and any unmatched text leave the total unchanged.
+      Select Case SelectedText
+         Case "+ 5 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, 5, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 10 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, 10, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 15 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, 15, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 30 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, 30, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 45 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, 45, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 1 Hour"
+            newTimeSpan = New TimeSpan(0, 1, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 2 Hours"
+            newTimeSpan = New TimeSpan(0, 2, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 3 Hours"
+            newTimeSpan = New TimeSpan(0, 3, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "+ 4 Hours"
+            newTimeSpan = New TimeSpan(0, 4, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case ""
+
+         Case "- 5 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, -5, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 10 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, -10, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 15 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, -15, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 30 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, -30, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 45 Minutes"
+            newTimeSpan = New TimeSpan(0, 0, -45, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 1 Hour"
+            newTimeSpan = New TimeSpan(0, -1, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 2 Hours"
+            newTimeSpan = New TimeSpan(0, -2, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 3 Hours"
+            newTimeSpan = New TimeSpan(0, -3, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+         Case "- 4 Hours"
+            newTimeSpan = New TimeSpan(0, -4, 0, 0, 0)
+            TotalTimeSpan = TotalTimeSpan.Add(newTimeSpan)
+      End Select
+
+      ' Subtracting more than the banked total clamps it to zero, e.g. 10 min minus 15 min gives
+      ' 0, not -5. Only the banked part is clamped; the elapsed run is still added by the tick.
+      If TotalTimeSpan.Ticks < 0 Then
+         TotalTimeSpan = New TimeSpan(0, 0, 0, 0, 0)   ' Produce TimeSpan of 0.
+      End If
+
+      Timer1_Tick(sender, e)
+   End Sub
+
+   Private Sub cboDurationValue_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+      LastTimeSpan = New TimeSpan
+      ' A preset replaces the total rather than adding to it, e.g. "1 Hr 30 Min" gives 90 minutes.
+      TotalTimeSpan = New TimeSpan
+      ' Produce a timespan of 0 using New TimeSpan() constructor.
+      Select Case sender.text
+         Case "15 Min"
+            TotalTimeSpan = New TimeSpan(0, 15, 0)
+         Case "30 Min"
+            TotalTimeSpan = New TimeSpan(0, 30, 0)
+         Case "45 Min"
+            TotalTimeSpan = New TimeSpan(0, 45, 0)
+         Case "1 Hr"
+            TotalTimeSpan = New TimeSpan(1, 0, 0)
+         Case "1 Hr 30 Min"
+            TotalTimeSpan = New TimeSpan(1, 30, 0)
+         Case "2 Hr"
+            TotalTimeSpan = New TimeSpan(2, 0, 0)
+         Case "2 Hr 30 Min"
+            TotalTimeSpan = New TimeSpan(2, 30, 0)
+         Case "3 Hr"
+            TotalTimeSpan = New TimeSpan(3, 0, 0)
+         Case "3 Hr 30 Min"
+            TotalTimeSpan = New TimeSpan(3, 30, 0)
+         Case "4 Hr"
+            TotalTimeSpan = New TimeSpan(4, 0, 0)
+         Case "4 Hr 30 Min"
+            TotalTimeSpan = New TimeSpan(4, 30, 0)
+         Case Else
+            TotalTimeSpan = New TimeSpan(0, 0, 0)
+      End Select
+      ' Restarting the elapsed count at the preset means the chosen value is shown without any
+      ' earlier run added to it.
+      StartTime = Date.Now
+      ' Timer1_Tick writes cboDurationValue.Text, which can change its selection and re-enter this
+      ' handler, so the handler is detached around the refresh. It is re-attached only while the
+      ' timer is stopped, because presets can be picked only then.
+      RemoveHandler cboDurationValue.SelectedIndexChanged, AddressOf cboDurationValue_SelectedIndexChanged
+      Timer1_Tick(sender, e)
+      If Timer1.Enabled = False Then
+         AddHandler cboDurationValue.SelectedIndexChanged, AddressOf cboDurationValue_SelectedIndexChanged
+      End If
+   End Sub
+
 End Class

@@ -572,7 +572,7 @@ Partial Public Class usrViewGeneric
     End Try
   End Sub
 
-  Public Sub RefreshGroup(ByVal Group As Group)
+  Public Sub RefreshGroup(ByVal Group As Act.Framework.Groups.Group)
 
     Try
       If HostApplication.CurrentViewName = "Act.UI.IGroupListView" Then

@@ -26,7 +26,7 @@ Imports Gallanex.Common.Utilities
 Partial Public Class usrViewGeneric
     Inherits System.Windows.Forms.UserControl
 
-    Private WithEvents EntityBindingSource As System.Windows.Forms.BindingSource
+    Private _EntityBindingSource As System.Windows.Forms.BindingSource
 
 #Region "Properties"
 #Region "Private Variables"

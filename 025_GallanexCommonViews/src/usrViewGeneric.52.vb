@@ -721,7 +721,7 @@ Partial Public Class usrViewGeneric
         End Set
 
     End Property
-    Private Sub SaveGroupsState(ByVal GridEX As GridEX)
+    Private Sub SaveGroupsState(ByVal GridEX As Janus.Windows.GridEX.GridEX)
         Try
             'Save the collapsed state of the groups 
             If GridEX.RootTable.Groups.Count = 0 Then

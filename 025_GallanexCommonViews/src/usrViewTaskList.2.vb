@@ -371,7 +371,7 @@ Partial Public Class UsrViewTaskList
 
 	Private usrGridEXActivities As usrGridEXActivities = Nothing
 
-	Private PreferencesTLP As Classes.Preferences_TLP = Nothing
+	Private PreferencesTLP As Classes.Preferences_TaskList = Nothing
 
 	Dim SkipRefresh As Boolean = False
 	Dim BindSelectors As Boolean = True

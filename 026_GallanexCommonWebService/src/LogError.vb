@@ -2,7 +2,7 @@ Imports System.IO.Path
 Imports System.IO.File
 Imports System.IO
 
-Public NotInheritable Class LogError
+Friend NotInheritable Class LogError
 
     Friend Shared sErrorLogFileName As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V10\\GallanexWebErrorLog.txt"
 

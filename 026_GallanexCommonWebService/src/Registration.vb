@@ -881,7 +881,7 @@ Partial Class Registration
         Try
 
             If (Me.GraceDateAddon - Now.Date).Days > Me.GraceDaysAddon Then
-                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString) 'reset defaulted back to current date
+                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString, SaltValue) 'reset defaulted back to current date
             End If
 
             If Me.GraceDateAddon < Now.Date Then
@@ -912,7 +912,7 @@ Partial Class Registration
             Catch ex As Exception
             End Try
             If (Me.GraceDateAddon - Now.Date).Days > Me.GraceDaysAddon Then
-                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString) 'reset defaulted back to current date
+                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString, SaltValue) 'reset defaulted back to current date
             End If
             If Me.GraceDateAddon < Now.Date Then
                 Return DisplayFREENagScreen(GallanexEnumorators.ProductMode.Nag, ACTAPP, ShowActivatePanel)
@@ -954,7 +954,7 @@ Partial Class Registration
                 Return GallanexEnumorators.ProductMode.Registered
             End Try
             If (Me.GraceDateAddon - Now.Date).Days > Me.GraceDaysAddon Then
-                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString) 'reset defaulted back to current date
+                Me.RegTable.Rows(0).Item("ProductCodeID") = Security.Encrypt(Now.Date.ToShortDateString, SaltValue) 'reset defaulted back to current date
             End If
             If Me.GraceDateAddon < Now.Date Then
                 Return DisplayNagScreen(GallanexEnumorators.ProductMode.Nag, ACTAPP, ShowActivatePanel)
@@ -983,7 +983,7 @@ Partial Class Registration
             End Try
 
             If (Me.GraceDateAddon - Now.Date).Days > Me.GraceDaysAddon Then
-                Me.RegTable.Rows(0).Item("ProductCodeID") = (Security.Encrypt(Now.Date.ToShortDateString)) 'reset defaulted back to current date
+                Me.RegTable.Rows(0).Item("ProductCodeID") = (Security.Encrypt(Now.Date.ToShortDateString, SaltValue)) 'reset defaulted back to current date
             End If
 
             If Me.GraceDateAddon < Now.Date Then

@@ -56,8 +56,8 @@ Public Class frmNagRegistration
             pnlTrial.Enabled = radAccountTrial.Checked
             pnlExisiting.Enabled = Not radAccountTrial.Checked
             ' Only the enabled panel gets a border, so the active choice stands out.
-            pnlExisiting.BorderStyle = If(pnlExisiting.Enabled = False, BorderStyle.None, BorderStyle.FixedSingle)
-            pnlTrial.BorderStyle = If(pnlExisiting.Enabled = False, BorderStyle.FixedSingle, BorderStyle.None)
+            pnlExisiting.BorderStyle = If(pnlExisiting.Enabled = False, Windows.Forms.BorderStyle.None, Windows.Forms.BorderStyle.FixedSingle)
+            pnlTrial.BorderStyle = If(pnlExisiting.Enabled = False, Windows.Forms.BorderStyle.FixedSingle, Windows.Forms.BorderStyle.None)
             llForgotPassword.Visible = Not radAccountTrial.Checked
 
             UiBtnOK.Text = IIf(radAccountTrial.Checked, "Continue", "Log In")

@@ -165,7 +165,7 @@ Public Class SDKExample
                     If UltraExplorerBar.Groups.IndexOf("Reports") > -1 Then CType(UltraExplorerBar.Groups("Reports").Container, Control).Controls(0).Controls(0).Controls(3).Visible = False
 
                 Catch ex As Exception
-                    LogError.Write(ex)
+                    LogError.Write(ex, "ACTAPP_CurrentViewChanged:NavBar")
                 End Try
 
                 ' The report menu's subitems are disabled before the menu itself is hidden.

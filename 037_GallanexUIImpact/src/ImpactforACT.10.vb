@@ -33,8 +33,10 @@ Partial Public Class ImpactforACT
     ''' <summary>
     ''' ShowViewCustom opens the welcome wizard for this URN instead of a view.
     ''' </summary>
+#If False Then ' A repeat of GALLANEX_URN_VIEW_NEW (the same URN), built once from ImpactforACT.vb.
     Public Const GALLANEX_URN_VIEW_NEW As String = _
      "act-ui://com.act/application/menu/view/CreateNewView"
+#End If
 #End Region
 
 

@@ -18,9 +18,11 @@ Partial Public Class ImpactforACT
 
 #Region " Declarations & Structures "
 
+#If False Then ' Repeats of PluginMode and GALLANEX_URN_VIEW_NEW, built once from ImpactforACT.vb.
     Private Const PluginMode As GallanexEnumorators.PluginMode = GallanexEnumorators.PluginMode.Configuration
 
     Public Const GALLANEX_URN_VIEW_NEW As String = "act-ui://com.act/application/menu/view/CreateNewView"
+#End If
 
 #End Region
 

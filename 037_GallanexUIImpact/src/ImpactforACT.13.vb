@@ -41,7 +41,9 @@ Partial Public Class ImpactforACT
     ''' This is the URN of the create-new-view entry, compared case-insensitively in the group click
     ''' handler.
     ''' </summary>
+#If False Then ' A repeat of GALLANEX_URN_VIEW_NEW, built once from ImpactforACT.vb.
     Public Const GALLANEX_URN_VIEW_NEW As String = "act-ui://com.act/application/menu/view/CreateNewView"
+#End If
 
     Private Sub ImpactNavBar_GroupClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.GroupEventArgs)
         Try

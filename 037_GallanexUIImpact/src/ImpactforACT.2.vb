@@ -18,10 +18,12 @@ Partial Public Class ImpactforACT
 #Region " Declarations "
 
   'System Constants
+#If False Then ' Repeats of PluginMode and oDSMathFunctions, built once from ImpactforACT.vb (a property there).
   Const PluginMode As GallanexEnumorators.PluginMode = GallanexEnumorators.PluginMode.ADXV4
 
   'System Variables
   Private WithEvents oDSMathFunctions As DataSet
+#End If
 
   'UIManagers
 

@@ -26,7 +26,9 @@ Partial Public Class ImpactforACT
     ''' <summary>
     ''' Fixed plugin identity, used to look up the product name shown in the About menu item.
     ''' </summary>
+#If False Then ' A repeat of PluginMode, built once from ImpactforACT.vb.
     Private Const PluginMode As GallanexEnumorators.PluginMode = Gallanex.Common.Utilities.GallanexEnumorators.PluginMode.ImpactforACT
+#End If
 
 #End Region
 

@@ -31,6 +31,7 @@ Implements IPlugin
 	''' <summary>
 	''' Fixed at Impact. OpenAbout picks its dialog by this value.
 	''' </summary>
+#If False Then ' A repeat of the class's declarations, built once from ImpactforACT.vb.
 	Private Const PluginMode As GallanexEnumorators.PluginMode = GallanexEnumorators.PluginMode.Impact
 	Private ProductMode As GallanexEnumorators.ProductMode
 	Public ApplicationMode As GallanexEnumorators.ApplicationMode
@@ -60,6 +61,7 @@ Implements IPlugin
 	''' This is shared and may be Nothing. Callers check before use.
 	''' </summary>
 	Friend Shared Property UltraExplorerBar As UltraExplorerBar
+#End If
 
 #End Region
 
@@ -347,7 +349,9 @@ Implements IPlugin
 	End Sub
 
 #Region "Preferences"
+#If False Then ' A repeat of CurrentViewName, built once from ImpactforACT.vb.
 	Private CurrentViewName As String
+#End If
 	''' <summary>
 	''' Order matters here. Own preferences load first, then each view that exists, then the custom
 	''' views and their UI. After that the view-changed handler is rerun with no event args, and the
@@ -395,7 +399,9 @@ Implements IPlugin
 	''' <summary>
 	''' This is shared and may be Nothing. OpenWelcomeWizard checks before showing it.
 	''' </summary>
+#If False Then ' A repeat of WelcomeWizard, built once from ImpactforACT.vb.
 	Friend Shared WelcomeWizard As WelcomeWizard
+#End If
 	Private Sub OpenWelcomeWizard()
 		Try
 			If (Me.ApplicationMode = GallanexEnumorators.ApplicationMode.OutlookView) Then Return

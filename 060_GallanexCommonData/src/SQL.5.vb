@@ -305,7 +305,7 @@ Partial Public Class SQL
                                 ' Any other alias is looked up as a custom sub-entity field. The
                                 ' lookup key is the entity name, a space and the full member. If
                                 ' it is not found, the member is dropped by returning empty.
-                                Dim acfield_ As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(String.Concat(entityname, " ", sDataMember), EntityManager)
+                                Dim acfield_ As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByANYString(String.Concat(entityname, " ", sDataMember), EntityManager)
                                 If Not acfield_ Is Nothing Then
                                     Select Case acfield_.ACTFieldType
                                         Case Act.Framework.Database.FieldDataType.eVarcharMax

@@ -251,7 +251,7 @@ Partial Public Class SQL
             Return SQLCurrentSelect + " " + SQLCurrentFrom + " " + SQLCurrentWhere + " " + SQLOrderCurrentBy
 
         Catch err As Exception
-            Dim errString As String = Utilities.LogError.Write(err, "GetSQLStatement")
+            Utilities.LogError.Write(err, "GetSQLStatement")
 
 
         End Try
@@ -341,7 +341,7 @@ Partial Public Class SQL
             Return SQLCurrentSelect + " " + SQLCurrentFrom + " " + SQLCurrentWhere + " " + SQLOrderCurrentBy
 
         Catch err As Exception
-            Dim errString As String = Utilities.LogError.Write(err, "GetSQLStatement")
+            Utilities.LogError.Write(err, "GetSQLStatement")
 
 
         End Try

@@ -234,7 +234,7 @@ Partial Public Class SQL
 			ParentEntityKeyFieldName = GetKeyFieldNameACTEntity(ParentEntityMode)
 
 			If Not sParentName Is Nothing Then
-				ParentEntityManager = CustomSubEntity.GetEntityManager(HostFramework, sParentName)
+				ParentEntityManager = Classes.CustomSubEntity.GetEntityManager(HostFramework, sParentName)
 				If Not ParentEntityManager Is Nothing Then
 					ParentEntityCustomTableName = GetViewNameCustomTable(ParentEntityManager, ParentEntityMode, EntityDataMode)
 					ParentLookupKey = GetKeyFieldNameCustomTable(ParentEntityManager)

@@ -16,7 +16,7 @@ Public NotInheritable Class frmAboutBox
             Me.lblCompany.Text = String.Format("Created by: {0}", SDKExample.AssemblyInfo.Company.ToString)
             Me.TextBoxDescription.Text = SDKExample.AssemblyInfo.Description
         Catch ex As Exception
-            Gallanex.Common.Classes.LogError.Write(ex, "frmAboutBox:Load")
+            Gallanex.Common.Utilities.LogError.Write(ex, "frmAboutBox:Load")
         End Try
     End Sub
 

@@ -63,7 +63,7 @@ Partial Public Class AttachedToCustomTable
     ''' ParentEntityName. The records themselves are kept. Returns False when nothing is selected,
     ''' the user declines, no entity is found, or an error is logged.
     ''' </summary>
-    Public Function SubItemRemove(ByVal mGridEX As GridEX) As Boolean
+    Public Function SubItemRemove(ByVal mGridEX As Janus.Windows.GridEX.GridEX) As Boolean
         Try
             If mGridEX.SelectedItems.Count = 0 Then Return False
             If GridEX_CustomTables.GetRow(GridEX_CustomTables.Row).DataRow IsNot Nothing Then
@@ -127,7 +127,7 @@ Partial Public Class AttachedToCustomTable
     ''' Permanently deletes the selected records after confirmation, raising before and after
     ''' notifications for each one. Returns False on decline, veto, failure or a logged error.
     ''' </summary>
-    Public Function SubItemDelete(ByVal mGridEX As GridEX) As Boolean
+    Public Function SubItemDelete(ByVal mGridEX As Janus.Windows.GridEX.GridEX) As Boolean
         Try
             If mGridEX.SelectedItems.Count = 0 Then Return False
             If GridEX_CustomTables.GetRow(GridEX_CustomTables.Row).DataRow IsNot Nothing Then
@@ -192,7 +192,7 @@ Partial Public Class AttachedToCustomTable
         Return False
     End Function
 
-    Public Sub SubItemDuplicate(ByVal mGridEX As GridEX)
+    Public Sub SubItemDuplicate(ByVal mGridEX As Janus.Windows.GridEX.GridEX)
         Try
             If mGridEX.SelectedItems.Count = 0 Then Exit Sub
             ' Works on the current row only, even when several rows are selected.

@@ -3,6 +3,7 @@ Imports Act.Framework.CustomEntities
 Imports Gallanex.Common.Utilities
 Imports System.ComponentModel
 Imports Act.Framework
+Imports Act.Framework.Database
 
 
 Namespace CustomControls

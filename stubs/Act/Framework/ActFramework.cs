@@ -18,9 +18,34 @@ namespace Act.Framework
         public Roles.RoleManager Roles { get; private set; }
         public CalendarDelegates.CalendarDelegateManager CalendarDelegates { get; private set; }
         public SupplementalFiles.SupplementalFileManager SupplementalFileManager { get; private set; }
+        /// <summary>Lookups of records by criteria.</summary>
+        public Lookups.LookupManager Lookups { get; private set; }
+        /// <summary>The custom tables of the database.</summary>
+        public CustomEntities.CustomEntityDescriptorManager CustomEntities { get; private set; }
+        /// <summary>The notes of the database.</summary>
+        public Notes.NoteManager Notes { get; private set; }
+        /// <summary>The schema's fields (define, refresh).</summary>
+        public Database.FieldDescriptorManager Fields { get; private set; }
+        /// <summary>The database lock that schema changes take.</summary>
+        public Database.DatabaseManager Database { get; private set; }
+        public Database.ActDatabase ActDatabase { get; private set; }
+        public Features.FeatureManager Features { get; private set; }
 
         /// <summary>The name of the database logged on to (the data file's name).</summary>
         public string CurrentDatabase { get; private set; }
+
+        /// <summary>The OLE DB connection strings of ACT!'s two providers, naming the data file and user logged on to.</summary>
+        public string CurrentACTOLEDB
+        {
+            get { return IsLoggedOn ? "Provider=ACTOLEDB.2;Data Source=" + databaseFile + ";User ID=" + CurrentUser.Name + ";Password=" : string.Empty; }
+        }
+
+        public string CurrentACTOLEDB2
+        {
+            get { return IsLoggedOn ? "Provider=ACTOLEDB2.1;Data Source=" + databaseFile + ";User ID=" + CurrentUser.Name + ";Password=" : string.Empty; }
+        }
+
+        private string databaseFile;
 
         public bool IsLoggedOn { get { return Store != null; } }
 
@@ -36,6 +61,7 @@ namespace Act.Framework
             Store = store;
             CurrentUser = user;
             CurrentDatabase = System.IO.Path.GetFileNameWithoutExtension(databaseFile);
+            this.databaseFile = databaseFile;
             Contacts = new Contacts.ContactManager(this);
             Companies = new Companies.CompanyManager(this);
             Groups = new Groups.GroupManager(this);
@@ -45,6 +71,13 @@ namespace Act.Framework
             Roles = new Roles.RoleManager();
             CalendarDelegates = new CalendarDelegates.CalendarDelegateManager(this);
             SupplementalFileManager = new SupplementalFiles.SupplementalFileManager(databaseFile);
+            Lookups = new Lookups.LookupManager(this);
+            CustomEntities = new CustomEntities.CustomEntityDescriptorManager(this);
+            Notes = new Notes.NoteManager(this);
+            Fields = new Database.FieldDescriptorManager(this);
+            Database = new Database.DatabaseManager();
+            ActDatabase = new Database.ActDatabase(CurrentDatabase);
+            Features = new Features.FeatureManager(this);
         }
 
         public void LogOff()

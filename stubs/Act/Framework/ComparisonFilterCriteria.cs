@@ -3,9 +3,18 @@ using System;
 
 namespace Act.Framework
 {
-    public abstract class ComparisonFilterCriteria
+    public class ComparisonFilterCriteria : IFilterCriteria
     {
-        public enum Operation { EqualTo }
+        private readonly Act.Framework.ComponentModel.DBFieldDescriptor field;
+
+        /// <summary>Records whose field compares with the value.</summary>
+        public ComparisonFilterCriteria(Act.Framework.ComponentModel.DBFieldDescriptor field, Operation comparison, object value) : this(comparison, value) { this.field = field; }
+
+        public string GetClause() { return (field == null ? "" : field.Name) + " = '" + Value + "'"; }
+
+        internal bool PassesRecord(Record record) { return field == null || Passes(record.Get(field.ColumnName)); }
+
+        public enum Operation { EqualTo, Equals }
 
         public Operation Comparison { get; private set; }
         public object Value { get; private set; }

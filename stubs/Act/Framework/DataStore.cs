@@ -24,6 +24,8 @@ namespace Act.Framework
                      "UseAllDayBanner:Boolean", "OrganizerID:Guid", "ContactIDs", "RecurCount:Int32");
             AddTable("ActivityType", "Name");
             AddTable("Priority", "Name");
+            AddTable("Field", "Table", "Column", "DisplayName", "Alias", "DataType");
+            AddDefinedColumns(path);
             Data.ReadXml(path, XmlReadMode.IgnoreSchema);
             Data.AcceptChanges();
         }
@@ -36,6 +38,25 @@ namespace Act.Framework
             {
                 string[] p = c.Split(':');
                 t.Columns.Add(p[0], p.Length > 1 ? Type.GetType("System." + p[1]) : typeof(string));
+            }
+        }
+
+        /// <summary>Adds the columns of the fields defined at run time (rows of the Field table) before the records are read.</summary>
+        private void AddDefinedColumns(string path)
+        {
+            DataSet fields = new DataSet("ActDatabase");
+            fields.Tables.Add(Table("Field").Clone());
+            fields.ReadXml(path, XmlReadMode.IgnoreSchema);
+            foreach (DataRow f in fields.Tables["Field"].Rows)
+            {
+                DataTable t = Table(f["Table"] as string ?? "");
+                string column = f["Column"] as string;
+                if (t != null && !string.IsNullOrEmpty(column) && !t.Columns.Contains(column))
+                {
+                    Database.FieldDataType type;
+                    if (!Enum.TryParse(f["DataType"] as string ?? "", true, out type)) type = Database.FieldDataType.Character;
+                    t.Columns.Add(column, FieldSchema.ValueType(type));
+                }
             }
         }
 

@@ -17,7 +17,8 @@ namespace Act.UI
         private readonly Dictionary<string, CommandHandler> commands = new Dictionary<string, CommandHandler>(StringComparer.OrdinalIgnoreCase);
         private readonly MenuStrip menu = new MenuStrip { Name = "menuStrip" };
         private readonly Panel viewPanel = new Panel { Name = "viewPanel", Dock = DockStyle.Fill };
-        private readonly FlowLayoutPanel navBar = new FlowLayoutPanel { Name = "navBar", Dock = DockStyle.Left, Width = 120, FlowDirection = FlowDirection.TopDown };
+        // ACT!'s navigation bar: an explorer bar that plug-ins find by its name, a group per view.
+        private readonly Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar navBar = new Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar { Name = "ultraExplorerBar1", Dock = DockStyle.Left, Width = 120 };
         private readonly List<ToolStrip> toolBars = new List<ToolStrip>();
         private readonly StatusStrip status = new StatusStrip();
         internal CalendarViewMode CalendarMode = CalendarViewMode.Day;
@@ -43,8 +44,12 @@ namespace Act.UI
         public UIOpportunityManager UIOpportunityManager { get; private set; }
         public UILookupManager UILookupManager { get; private set; }
 
+        /// <summary>The program's main window: the ActApplication made last.</summary>
+        public static ActApplication Instance { get; private set; }
+
         public ActApplication()
         {
+            Instance = this;
             Text = "ACT! (stand-in)";
             ClientSize = new System.Drawing.Size(900, 600);
             ActFramework = new Act.Framework.ActFramework();
@@ -96,8 +101,11 @@ namespace Act.UI
                 string urn = UrnMenu + "/" + nav[1];
                 Button b = new Button { Text = nav[0], Width = 110, Name = "nav" + nav[0].Replace(" ", "") };
                 b.Click += delegate { ExecuteCommand(urn); };
-                navBar.Controls.Add(b);
+                b.Dock = DockStyle.Top;
+                navBar.Groups.Add(nav[0], nav[0]).Container.Controls.Add(b);
+                navBar.Groups[nav[0]].Tag = urn;
             }
+            navBar.GroupClick += (s, e) => ExecuteCommand((string)e.Group.Tag);
             Controls.Add(viewPanel);
             Controls.Add(navBar);
             Controls.Add(status);
@@ -150,7 +158,7 @@ namespace Act.UI
             toolBars.Clear();
             foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)
             {
-                if (bar == menus || (bar.Name == "Reports" && CurrentViewName != "Act.UI.IReportListView")) continue;
+                if (bar == menus || !bar.IsVisible || (bar.Name == "Reports" && CurrentViewName != "Act.UI.IReportListView")) continue;
                 ToolStrip strip = new ToolStrip { Name = bar.Name };
                 foreach (CommandBarControl c in bar.ControlCollection)
                     if (c.IsVisible) strip.Items.Add(MenuItem(c));
@@ -174,19 +182,34 @@ namespace Act.UI
             if (c.SubItems.Length == 0)
             {
                 string urn = c.Urn;
-                item.Click += delegate { ExecuteCommand(urn); };
+                item.Click += delegate { c.PerformClick(); ExecuteCommand(urn); };
             }
             return item;
         }
 
+        /// <summary>The command bars the current view shows: every bar but the menus, the Reports bar only in
+        /// the report list.</summary>
+        public CommandBar[] CurrentViewCommandBars
+        {
+            get
+            {
+                List<CommandBar> bars = new List<CommandBar>();
+                CommandBar menus = Explorer.CommandBarCollection["Connected Menus"];
+                foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)
+                    if (bar != menus && (bar.Name != "Reports" || CurrentViewName == "Act.UI.IReportListView")) bars.Add(bar);
+                return bars.ToArray();
+            }
+        }
+
         /// <summary>Runs the command registered for a URN (nothing when none is).</summary>
-        internal void ExecuteCommand(string urn)
+        public void ExecuteCommand(string urn)
         {
             CommandHandler h;
             if (commands.TryGetValue(urn, out h)) h(urn);
         }
 
         public void RegisterCommand(string urn, CommandHandler handler, RegisterType type) { commands[urn] = handler; }
+        public void RegisterCommand(string urn, CommandHandler handler) { commands[urn] = handler; }
 
         public void RevokeCommand(string urn) { commands.Remove(urn); }
 

@@ -15,6 +15,31 @@ namespace Act.UI
         /// <summary>The current lookup: a UILookupManager.SimpleContactQuery or a ContactLookup.</summary>
         public object CurrentContactQuery { get; internal set; }
 
+        /// <summary>Whether a database synchronisation runs (the stand-in has none, so it stays false).</summary>
+        public bool DatabaseSyncIsActive { get; internal set; }
+
+        /// <summary>Whether the current lookup is the one of all contacts.</summary>
+        public bool IsCurrentContactQueryAllContacts { get { return CurrentContactQuery is UILookupManager.SimpleContactQuery; } }
+
+        /// <summary>Makes a list of contacts the current lookup (its first contact the current one).</summary>
+        public void SetCurrentContactList(Act.Framework.Contacts.ContactList list, object query, bool keepCurrentContact)
+        {
+            CurrentContactList = list;
+            CurrentContactQuery = query;
+            if (!keepCurrentContact && list != null && list.Count > 0) CurrentContact = list.Items[0];
+        }
+
+        public void SetCurrentContactList(Act.Framework.Contacts.ContactList list, object query)
+        {
+            SetCurrentContactList(list, query, false);
+        }
+
+        /// <summary>Raised around a change of the detail view's layout (the stand-in keeps one layout, so none is raised yet).</summary>
+        public event LayoutChangingEventHandler LayoutChanging;
+        public event LayoutEventHandler LayoutChanged;
+        public event LayoutEventHandler LayoutLoading;
+        public event LayoutEventHandler LayoutLoaded;
+
         internal ActApplicationState() { }
     }
 }

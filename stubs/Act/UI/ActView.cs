@@ -9,7 +9,7 @@ using Act.Framework;
 
 namespace Act.UI
 {
-    internal class ActView : UserControl, ICalendarView
+    internal class ActView : UserControl, ICalendarView, IView
     {
         internal readonly string ViewName;
         private readonly CalendarViewMode mode;

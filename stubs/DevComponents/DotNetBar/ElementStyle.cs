@@ -4,6 +4,10 @@ namespace DevComponents.DotNetBar
     public class ElementStyle
     {
         public eColorSchemePart BackColor2SchemePart { get; set; }
+        public System.Drawing.Color BackColor { get; set; }
+        public System.Drawing.Color BorderBottomColor { get; set; }
+        public System.Drawing.Color BorderColor { get; set; }
+        public System.Drawing.Color BorderTopColor { get; set; }
         public int BackColorGradientAngle { get; set; }
         public eColorSchemePart BackColorSchemePart { get; set; }
         public eStyleBorderType BorderBottom { get; set; }

@@ -1,5 +1,5 @@
 // Stand-in for DevComponents.DotNetBar.eStyleBorderType.
 namespace DevComponents.DotNetBar
 {
-    public enum eStyleBorderType { None, Solid }
+    public enum eStyleBorderType { None, Solid, Etched }
 }

@@ -4,6 +4,8 @@ namespace DevExpress.XtraBars
     public class BarButtonItem
     {
         public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
+        public string Caption { get; set; }
+        public bool Enabled { get; set; } = true;
 
     }
 }

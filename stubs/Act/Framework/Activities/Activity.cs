@@ -3,7 +3,7 @@ using System;
 
 namespace Act.Framework.Activities
 {
-    public class Activity : ActivityTemplate
+    public class Activity : ActivityTemplate, IActivity
     {
         private ActivityRecurSpec recurSpec;
 

@@ -21,6 +21,7 @@ namespace Act.Framework.Activities
             foreach (Record r in framework.Store.Records("Activity"))
             {
                 Activity a = new Activity(framework, r);
+                if (a.IsCleared) cleared.Add(r.ID);
                 a.Record.Saved += OnSaved;
                 all.Add(a);
             }
@@ -63,6 +64,14 @@ namespace Act.Framework.Activities
             return types.ToArray();
         }
 
+        /// <summary>The activity type at this position among the database's types (in the sample data
+        /// 0 is Call, 1 Meeting, 2 To-do); null where there is none.</summary>
+        public ActivityType GetActivityType(int index)
+        {
+            ActivityType[] types = GetActivityTypes(true);
+            return index >= 0 && index < types.Length ? types[index] : null;
+        }
+
         public ActivityPriority[] GetActivityPriorities(bool includeCustom)
         {
             List<ActivityPriority> list = new List<ActivityPriority>();
@@ -86,8 +95,23 @@ namespace Act.Framework.Activities
             OnSaved(this, EventArgs.Empty);
         }
 
+        /// <summary>What ActivityCleared runs: the activity that was cleared.</summary>
+        public delegate void ActivityClearedHandler(IActivity activity);
+
+        /// <summary>Raised after an activity is saved cleared that was not cleared before.</summary>
+        public event ActivityClearedHandler ActivityCleared;
+
+        // The activities known to be cleared, so that ActivityCleared comes once per clearing.
+        private readonly HashSet<Guid> cleared = new HashSet<Guid>();
+
         internal void OnSaved(object sender, EventArgs e)
         {
+            Record r = sender as Record;
+            if (r != null && r.Table == "Activity")
+            {
+                if (!r.Get("IsCleared", false)) cleared.Remove(r.ID);
+                else if (cleared.Add(r.ID) && ActivityCleared != null) ActivityCleared(new Activity(framework, r));
+            }
             if (suspended == 0 && Changed != null) Changed(this, EventArgs.Empty);
         }
 

@@ -1,7 +1,10 @@
-// Stands in for Act.Framework.Companies.CompanyFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Companies.CompanyFieldDescriptor: a field of the Company table.
 namespace Act.Framework.Companies
 {
-    public class CompanyFieldDescriptor
+    public class CompanyFieldDescriptor : Act.Framework.MutableEntities.MutableEntityFieldDescriptor
     {
+        public CompanyFieldDescriptor() { }
+
+        internal CompanyFieldDescriptor(DataStore store, string column) : base(store, "Company", column) { }
     }
 }

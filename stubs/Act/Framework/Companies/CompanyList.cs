@@ -1,7 +1,21 @@
-// Stands in for Act.Framework.Companies.CompanyList (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Companies.CompanyList: a list of company records (a look-up's result).
+using System.Collections;
+using System.Collections.Generic;
+
 namespace Act.Framework.Companies
 {
-    public class CompanyList
+    public class CompanyList : IEnumerable
     {
+        internal readonly List<Company> Items;
+
+        public CompanyList() { Items = new List<Company>(); }
+
+        internal CompanyList(IEnumerable<Company> records) { Items = new List<Company>(records); }
+
+        public int Count { get { return Items.Count; } }
+
+        public Company this[int index] { get { return Items[index]; } }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
     }
 }

@@ -1,7 +1,104 @@
-// Stands in for Act.Framework.ComponentModel.DBFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.ComponentModel.DBFieldDescriptor: a field of a table of the database
+// (one column of the stand-in's data file), read and written on a record through GetValue/SetValue.
+// Its display name, alias and ACT! data type come from the Field table (see FieldSchema).
+using System;
+using System.Data;
+
 namespace Act.Framework.ComponentModel
 {
     public class DBFieldDescriptor
     {
+        internal DataStore Store;
+        internal string StoreTable;
+        internal string StoreColumn;
+
+        public DBFieldDescriptor() { }
+
+        internal DBFieldDescriptor(DataStore store, string table, string column)
+        {
+            Store = store; StoreTable = table; StoreColumn = column;
+        }
+
+        private DataRow Definition { get { return Store == null ? null : FieldSchema.Definition(Store, StoreTable, StoreColumn); } }
+
+        /// <summary>The table's name in ACT!'s terms (TBL_CONTACT).</summary>
+        public string TableName { get { return StoreTable == null ? null : FieldSchema.TableName(StoreTable); } }
+
+        /// <summary>The column the field is stored in (a column a record got by its real name, TBL_X.COLUMN, without the table).</summary>
+        public string ColumnName
+        {
+            get
+            {
+                if (StoreColumn == null) return null;
+                string prefix = TableName + ".";
+                return StoreColumn.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) ? StoreColumn.Substring(prefix.Length) : StoreColumn;
+            }
+        }
+
+        /// <summary>The real name: TABLE.COLUMN.</summary>
+        public string Name { get { return StoreColumn == null ? null : TableName + "." + ColumnName.ToUpperInvariant(); } }
+
+        /// <summary>The name users see: the Field table's display name, else the column.</summary>
+        public string DisplayName
+        {
+            get
+            {
+                DataRow d = Definition;
+                string name = d == null ? null : d["DisplayName"] as string;
+                return string.IsNullOrEmpty(name) ? StoreColumn : name;
+            }
+        }
+
+        /// <summary>The field's alias, or null when it has none.</summary>
+        public string Alias
+        {
+            get
+            {
+                DataRow d = Definition;
+                string alias = d == null ? null : d["Alias"] as string;
+                return string.IsNullOrEmpty(alias) ? null : alias;
+            }
+        }
+
+        public Act.Framework.Database.FieldDataType ACTFieldType
+        {
+            get { return Store == null ? Act.Framework.Database.FieldDataType.Character : FieldSchema.DataType(Store, StoreTable, StoreColumn); }
+        }
+
+        /// <summary>The .NET type of the field's values.</summary>
+        public Type PropertyType { get { return FieldSchema.ValueType(ACTFieldType); } }
+
+        public bool IsReadOnly
+        {
+            get
+            {
+                DataTable t = Store == null ? null : Store.Table(StoreTable);
+                return t == null || !t.Columns.Contains(StoreColumn) || t.Columns[StoreColumn].ReadOnly;
+            }
+        }
+
+        /// <summary>The field's value on a record (a contact, company, group, opportunity or custom record).</summary>
+        public object GetValue(object entity)
+        {
+            return RecordOf(entity).Get(StoreColumn);
+        }
+
+        /// <summary>Sets the field on a record; the record's Update() writes it.</summary>
+        public void SetValue(object entity, object value)
+        {
+            if (IsReadOnly) throw new InvalidOperationException("The field " + Name + " is read-only.");
+            RecordOf(entity).Set(StoreColumn, value == DBNull.Value ? null : value);
+        }
+
+        private Record RecordOf(object entity)
+        {
+            Act.Framework.MutableEntities.MutableEntity e = entity as Act.Framework.MutableEntities.MutableEntity;
+            if (e == null) throw new ArgumentException("Not a record of the database.", "entity");
+            if (!string.Equals(e.Record.Table, StoreTable, StringComparison.OrdinalIgnoreCase))
+                throw new ArgumentException("The field " + Name + " is not a field of a " + e.Record.Table + " record.", "entity");
+            return e.Record;
+        }
+
+        public override string ToString() { return DisplayName; }
     }
 }

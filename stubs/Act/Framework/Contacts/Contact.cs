@@ -11,6 +11,13 @@ namespace Act.Framework.Contacts
             set { Record.Set("FullName", value); }
         }
 
+        /// <summary>The contact's company name.</summary>
+        public string Company
+        {
+            get { return Record.Get<string>("Company", ""); }
+            set { Record.Set("Company", value); }
+        }
+
         public override string ToString() { return FullName; }
     }
 }

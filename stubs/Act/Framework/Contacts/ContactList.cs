@@ -11,6 +11,7 @@ namespace Act.Framework.Contacts
         internal ContactList(IEnumerable<Contact> contacts) { Items = new List<Contact>(contacts); }
 
         public int Count { get { return Items.Count; } }
+        public Contact this[int index] { get { return Items[index]; } }
 
         public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
     }

@@ -37,11 +37,64 @@ namespace Act.Framework.Contacts
             DataTable t = framework.Store.Table("Contact");
             string column = realName.Substring(realName.LastIndexOf('.') + 1);
             foreach (string name in new[] { realName, column })
-                if (t.Columns.Contains(name)) return new ContactFieldDescriptor { Column = t.Columns[name].ColumnName };
+                if (t.Columns.Contains(name)) return new ContactFieldDescriptor(framework.Store, t.Columns[name].ColumnName);
             if (throwIfNotFound) throw new System.ArgumentException("No contact field " + realName, "realName");
             return null;
         }
 
         public ContactList GetContactAsContactList(Contact contact) { return new ContactList(new[] { contact }); }
+
+        /// <summary>A new contact; Update() writes it to the database.</summary>
+        public Contact CreateContact() { return new Contact(new Record(framework.Store, "Contact", null)); }
+
+        /// <summary>The fields of the Contact table.</summary>
+        public ContactFieldDescriptor[] GetFieldDescriptors() { return GetContactFieldDescriptors(); }
+
+        /// <summary>The fields of the Contact table.</summary>
+        public ContactFieldDescriptor[] GetContactFieldDescriptors()
+        {
+            List<ContactFieldDescriptor> all = new List<ContactFieldDescriptor>();
+            foreach (string c in FieldSchema.Columns(framework.Store, "Contact"))
+                all.Add(new ContactFieldDescriptor(framework.Store, c));
+            return all.ToArray();
+        }
+
+        /// <summary>The field of the given name, read as the name type says (a real name, TBL_CONTACT.COLUMN or the column, or a display name); Nothing when no field has it.</summary>
+        public ContactFieldDescriptor GetContactFieldDescriptor(string name, Act.Framework.MutableEntities.FieldNameType nameType)
+        {
+            foreach (ContactFieldDescriptor f in GetContactFieldDescriptors())
+            {
+                bool match = nameType == Act.Framework.MutableEntities.FieldNameType.DisplayName
+                    ? string.Equals(f.DisplayName, name, System.StringComparison.OrdinalIgnoreCase)
+                    : string.Equals(f.Name, name, System.StringComparison.OrdinalIgnoreCase) || string.Equals(f.ColumnName, name, System.StringComparison.OrdinalIgnoreCase);
+                if (match) return f;
+            }
+            return null;
+        }
+
+        /// <summary>The contact records of the database's users, in the order of the users.</summary>
+        public ContactList GetContactsUsers(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            List<Contact> found = new List<Contact>();
+            foreach (Record u in framework.Store.Records("User"))
+            {
+                Contact c = Get(u.Get<System.Guid>("ContactID", System.Guid.Empty));
+                if (c != null) found.Add(c);
+            }
+            return new ContactList(found);
+        }
+
+        /// <summary>The contacts of the given IDs that exist, in the order of the IDs.</summary>
+        public ContactList GetContactsByID(Act.Shared.Collections.SortCriteria[] sortCriteria, System.Guid[] ids)
+        {
+            List<Contact> found = new List<Contact>();
+            if (ids != null)
+                foreach (System.Guid id in ids)
+                {
+                    Contact c = Get(id);
+                    if (c != null) found.Add(c);
+                }
+            return new ContactList(found);
+        }
     }
 }

@@ -1,7 +1,10 @@
-// Stands in for Act.Framework.CustomEntities.CustomEntityFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.CustomEntities.CustomEntityFieldDescriptor: a field of a custom table (a column of its
+// records' table), read and written on its records like the fields of the other tables.
 namespace Act.Framework.CustomEntities
 {
-    public class CustomEntityFieldDescriptor
+    public class CustomEntityFieldDescriptor : Act.Framework.MutableEntities.MutableEntityFieldDescriptor
     {
+        public CustomEntityFieldDescriptor() { }
+        internal CustomEntityFieldDescriptor(DataStore store, string table, string column) : base(store, table, column) { }
     }
 }

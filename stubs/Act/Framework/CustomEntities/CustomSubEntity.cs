@@ -11,5 +11,51 @@ namespace Act.Framework.CustomEntities
 
         /// <summary>Raised after the record is written.</summary>
         public event System.EventHandler Updated;
+
+        // The parents a record is attached to, kept as lists of IDs; Update() writes them.
+        public void SetContacts(Act.Framework.Contacts.ContactList contacts) { SetLinks("ContactIDs", contacts); }
+        public void SetCompanies(Act.Framework.Companies.CompanyList companies) { SetLinks("CompanyIDs", companies); }
+        public void SetGroups(Act.Framework.Groups.GroupList groups) { SetLinks("GroupIDs", groups); }
+        public void SetOpportunities(Act.Framework.Opportunities.OpportunityList opportunities) { SetLinks("OpportunityIDs", opportunities); }
+
+        public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return new Act.Framework.Contacts.ContactList(Linked("ContactIDs", "Contact", r => new Act.Framework.Contacts.Contact(r)));
+        }
+        public Act.Framework.Companies.CompanyList GetCompanies(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return new Act.Framework.Companies.CompanyList(Linked("CompanyIDs", "Company", r => new Act.Framework.Companies.Company(r)));
+        }
+        public Act.Framework.Groups.GroupList GetGroups(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return new Act.Framework.Groups.GroupList(Linked("GroupIDs", "Group", r => new Act.Framework.Groups.Group(r)));
+        }
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return new Act.Framework.Opportunities.OpportunityList(Linked("OpportunityIDs", "Opportunity", r => new Act.Framework.Opportunities.Opportunity(r)));
+        }
+
+        /// <summary>The user who manages the record.</summary>
+        public void SetRecordManager(Act.Framework.Users.User user) { Record.Set("RecordManagerIDs", user == null ? null : user.ID.ToString()); }
+
+        private void SetLinks(string column, System.Collections.IEnumerable records)
+        {
+            var ids = new System.Collections.Generic.List<string>();
+            if (records != null)
+                foreach (Act.Framework.MutableEntities.MutableEntity e in records)
+                    if (e != null && e.ID != System.Guid.Empty) ids.Add(e.ID.ToString());
+            Record.Set(column, string.Join(",", ids.ToArray()));
+        }
+
+        private System.Collections.Generic.List<T> Linked<T>(string column, string table, System.Func<Record, T> make)
+        {
+            var found = new System.Collections.Generic.List<T>();
+            foreach (string id in (Record.Get<string>(column, "") ?? "").Split(new[] { ',' }, System.StringSplitOptions.RemoveEmptyEntries))
+            {
+                System.Data.DataRow row = Record.Store.Find(table, new System.Guid(id));
+                if (row != null) found.Add(make(new Record(Record.Store, table, row)));
+            }
+            return found;
+        }
     }
 }

@@ -1,7 +1,10 @@
-// Stands in for Act.Framework.Groups.GroupFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Groups.GroupFieldDescriptor: a field of the Group table.
 namespace Act.Framework.Groups
 {
-    public class GroupFieldDescriptor
+    public class GroupFieldDescriptor : Act.Framework.MutableEntities.MutableEntityFieldDescriptor
     {
+        public GroupFieldDescriptor() { }
+
+        internal GroupFieldDescriptor(DataStore store, string column) : base(store, "Group", column) { }
     }
 }

@@ -1,7 +1,21 @@
-// Stands in for Act.Framework.Groups.GroupList (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Groups.GroupList: a list of group records (a look-up's result).
+using System.Collections;
+using System.Collections.Generic;
+
 namespace Act.Framework.Groups
 {
-    public class GroupList
+    public class GroupList : IEnumerable
     {
+        internal readonly List<Group> Items;
+
+        public GroupList() { Items = new List<Group>(); }
+
+        internal GroupList(IEnumerable<Group> records) { Items = new List<Group>(records); }
+
+        public int Count { get { return Items.Count; } }
+
+        public Group this[int index] { get { return Items[index]; } }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
     }
 }

@@ -1,7 +1,11 @@
-// Stands in for Act.Framework.Histories.HistoryFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Histories.HistoryFieldDescriptor: a field of the History table, read on a record like the
+// fields of the other tables.
 namespace Act.Framework.Histories
 {
-    public class HistoryFieldDescriptor
+    public class HistoryFieldDescriptor : Act.Framework.ComponentModel.DBFieldDescriptor
     {
+        public HistoryFieldDescriptor() { }
+
+        internal HistoryFieldDescriptor(DataStore store, string column) : base(store, "History", column) { }
     }
 }

@@ -8,10 +8,68 @@ namespace Act.Framework.Lookups
 
         internal Criteria(string fieldName, string value) { FieldName = fieldName; Value = value; }
 
+        /// <summary>A criterion as ACT!'s lookups take it: the field (column), how it compares, with what, and how it joins the next criterion.</summary>
+        public Criteria(LogicalOperator logicalOperator, int leftParens, int rightParens, CriteriaColumn column, OperatorEnum op, object value)
+        {
+            LogicalOperator = logicalOperator;
+            FieldName = column == null ? null : column.Column;
+            Operator = op;
+            Compared = value;
+            Value = value == null || value is ValueEnum ? null : value.ToString();
+        }
+
+        /// <summary>How the criterion joins the next one.</summary>
+        public LogicalOperator LogicalOperator { get; set; }
+        internal readonly OperatorEnum? Operator;
+        internal readonly object Compared;
+
+        /// <summary>Whether the record meets the criteria, each joined to the next by its logical operator (And before Or).</summary>
+        internal static bool MatchesAll(Criteria[] criteria, Record record)
+        {
+            if (criteria == null || criteria.Length == 0) return true;
+            bool any = false, term = true;
+            for (int i = 0; i < criteria.Length; i++)
+            {
+                term = term && criteria[i].Matches(record);
+                if (criteria[i].LogicalOperator == LogicalOperator.Or || i == criteria.Length - 1) { any = any || term; term = true; }
+            }
+            return any;
+        }
+
         internal bool Matches(Record record)
         {
+            if (Operator.HasValue) return Compare(record.Get(FieldName));
             object v = record.Get(FieldName);
             return v != null && v.ToString().IndexOf(Value, System.StringComparison.OrdinalIgnoreCase) >= 0;
+        }
+        private bool Compare(object v)
+        {
+            string text = v == null ? "" : v.ToString();
+            string value = Value ?? "";
+            switch (Operator.Value)
+            {
+                case OperatorEnum.IsNull: case OperatorEnum.IsNullValue: case OperatorEnum.IS_EMPTY: case OperatorEnum.DoesNotHaveValue:
+                    return text.Length == 0;
+                case OperatorEnum.IsNotNull: case OperatorEnum.NotNull: case OperatorEnum.NotEmpty: case OperatorEnum.IsNotEmpty: case OperatorEnum.IS_NOTEMPTY: case OperatorEnum.DoesHaveValue: case OperatorEnum.IsNotBlank:
+                    return text.Length > 0;
+                case OperatorEnum.Contains: case OperatorEnum.Containing_the_text: case OperatorEnum.Like:
+                    return text.IndexOf(value, System.StringComparison.OrdinalIgnoreCase) >= 0;
+                case OperatorEnum.BeginsWith: case OperatorEnum.Starting_with: case OperatorEnum.BEGINS:
+                    return text.StartsWith(value, System.StringComparison.OrdinalIgnoreCase);
+                case OperatorEnum.EndsWith: case OperatorEnum.EndingWith: case OperatorEnum.ENDS:
+                    return text.EndsWith(value, System.StringComparison.OrdinalIgnoreCase);
+                case OperatorEnum.NotEqual: case OperatorEnum.NotEquals: case OperatorEnum.NotEqualTo: case OperatorEnum.DoNotEqual: case OperatorEnum.IS_NOT_EQUAL_TO:
+                    return !Same(v, text, value);
+                default:
+                    return Same(v, text, value);
+            }
+        }
+
+        private static bool Same(object v, string text, string value)
+        {
+            decimal a, b;
+            if (v != null && !(v is string) && decimal.TryParse(text, out a) && decimal.TryParse(value, out b)) return a == b;
+            return string.Equals(text.Trim(), value.Trim(), System.StringComparison.OrdinalIgnoreCase);
         }
     }
 }

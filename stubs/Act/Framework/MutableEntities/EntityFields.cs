@@ -11,7 +11,30 @@ namespace Act.Framework.MutableEntities
         public object this[string name, bool isRealName]
         {
             get { return record.Get(name); }
-            set { record.Set(name, value); }
+            set
+            {
+                bool changed = !object.Equals(record.Get(name), value);
+                record.Set(name, value);
+                Handlers h;
+                if (changed && handlers.TryGetValue(Key, out h) && h.Value != null) h.Value(name);
+            }
+        }
+
+        /// <summary>What FieldChanged runs: the name of the field that changed.</summary>
+        public delegate void FieldChangedHandler(string fieldName);
+
+        // Fields is a new object at every call, so handlers are kept with the record's row (or the record
+        // while it has none): a handler added through one Fields object hears a change made through another.
+        private sealed class Handlers { public FieldChangedHandler Value; }
+        private static readonly System.Runtime.CompilerServices.ConditionalWeakTable<object, Handlers> handlers =
+            new System.Runtime.CompilerServices.ConditionalWeakTable<object, Handlers>();
+        private object Key { get { return (object)record.Row ?? record; } }
+
+        /// <summary>Raised after a field of this record is set to a different value.</summary>
+        public event FieldChangedHandler FieldChanged
+        {
+            add { Handlers h = handlers.GetOrCreateValue(Key); h.Value += value; }
+            remove { Handlers h; if (handlers.TryGetValue(Key, out h)) h.Value -= value; }
         }
     }
 }

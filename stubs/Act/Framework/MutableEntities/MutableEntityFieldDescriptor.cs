@@ -1,7 +1,11 @@
-// Stands in for Act.Framework.MutableEntities.MutableEntityFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.MutableEntities.MutableEntityFieldDescriptor: a field of a table of
+// records that can be changed (contacts, companies, groups, opportunities, custom tables).
 namespace Act.Framework.MutableEntities
 {
-    public class MutableEntityFieldDescriptor
+    public class MutableEntityFieldDescriptor : Act.Framework.ComponentModel.DBFieldDescriptor
     {
+        public MutableEntityFieldDescriptor() { }
+
+        internal MutableEntityFieldDescriptor(DataStore store, string table, string column) : base(store, table, column) { }
     }
 }

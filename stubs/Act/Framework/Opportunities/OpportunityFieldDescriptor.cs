@@ -1,7 +1,10 @@
-// Stands in for Act.Framework.Opportunities.OpportunityFieldDescriptor (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Opportunities.OpportunityFieldDescriptor: a field of the Opportunity table.
 namespace Act.Framework.Opportunities
 {
-    public class OpportunityFieldDescriptor
+    public class OpportunityFieldDescriptor : Act.Framework.MutableEntities.MutableEntityFieldDescriptor
     {
+        public OpportunityFieldDescriptor() { }
+
+        internal OpportunityFieldDescriptor(DataStore store, string column) : base(store, "Opportunity", column) { }
     }
 }

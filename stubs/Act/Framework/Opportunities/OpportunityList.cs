@@ -1,7 +1,21 @@
-// Stands in for Act.Framework.Opportunities.OpportunityList (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.Opportunities.OpportunityList: a list of opportunity records (a look-up's result).
+using System.Collections;
+using System.Collections.Generic;
+
 namespace Act.Framework.Opportunities
 {
-    public class OpportunityList
+    public class OpportunityList : IEnumerable
     {
+        internal readonly List<Opportunity> Items;
+
+        public OpportunityList() { Items = new List<Opportunity>(); }
+
+        internal OpportunityList(IEnumerable<Opportunity> records) { Items = new List<Opportunity>(records); }
+
+        public int Count { get { return Items.Count; } }
+
+        public Opportunity this[int index] { get { return Items[index]; } }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
     }
 }

@@ -20,6 +20,13 @@ namespace Act.Framework.Users
             }
         }
 
+        /// <summary>The user of that name (any case), or null.</summary>
+        public User GetUser(string userName)
+        {
+            foreach (User u in Users)
+                if (string.Equals(u.Name, userName, System.StringComparison.OrdinalIgnoreCase)) return u;
+            return null;
+        }
         /// <summary>The user whose contact record this is, or null.</summary>
         public User GetUser(Act.Framework.Contacts.Contact contact)
         {

@@ -7,5 +7,10 @@ namespace Act.UI.Core
         public CommandBarControlCollection ControlCollection { get; private set; }
 
         internal CommandBar(string name) { Name = name; ControlCollection = new CommandBarControlCollection(); }
+
+        private bool isVisible = true;
+
+        /// <summary>Whether the main window shows this bar (it shows every change at once).</summary>
+        public bool IsVisible { get { return isVisible; } set { isVisible = value; CommandBarControl.Changed(); } }
     }
 }

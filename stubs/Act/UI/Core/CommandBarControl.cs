@@ -7,7 +7,16 @@ namespace Act.UI.Core
 {
     public class CommandBarControl
     {
-        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText }
+        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText, TextAndIcon }
+
+        /// <summary>What an item's Click runs: the item and empty event data (a Visual Basic handler may
+        /// take (sender, e) or no arguments).</summary>
+        public delegate void ItemClicked(object sender, EventArgs e);
+
+        /// <summary>Raised when the item is chosen in the main window, before its command runs.</summary>
+        public event ItemClicked Click;
+
+        internal void PerformClick() { if (Click != null) Click(this, EventArgs.Empty); }
 
         /// <summary>Raised after any item changes, so that the main window shows it.</summary>
         internal static event EventHandler AnyChanged;

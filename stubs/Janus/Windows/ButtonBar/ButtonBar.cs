@@ -20,6 +20,18 @@ namespace Janus.Windows.ButtonBar
 
         public AlphaMode AlphaMode { get; set; }
 
+        /// <summary>Writes the groups and items to the stream (XML).</summary>
+        public void SaveLayoutFile(System.IO.Stream stream)
+        {
+            ButtonBarLayoutFile.Save(this, stream);
+        }
+
+        /// <summary>Replaces the groups and items with those of a layout written by SaveLayoutFile.</summary>
+        public void LoadLayoutFile(System.IO.Stream stream)
+        {
+            ButtonBarLayoutFile.Load(this, stream);
+        }
+
         public ButtonBarGroup SelectedGroup
         {
             get { return selectedGroup; }

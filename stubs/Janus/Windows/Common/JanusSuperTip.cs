@@ -5,5 +5,23 @@ namespace Janus.Windows.Common
     {
         public event System.EventHandler<Janus.Windows.Common.ToolTipPopUpEventArgs> ToolTipPopUp;
 
+        private readonly System.Collections.Generic.Dictionary<object, SuperTipSettings> tips = new System.Collections.Generic.Dictionary<object, SuperTipSettings>();
+
+        /// <summary>Gives the component its tip; null settings take it away.</summary>
+        public void SetSuperTip(object component, SuperTipSettings settings)
+        {
+            if (settings == null)
+                tips.Remove(component);
+            else
+                tips[component] = settings;
+        }
+
+        /// <summary>The component's tip, or null.</summary>
+        public SuperTipSettings GetSuperTip(object component)
+        {
+            SuperTipSettings settings;
+            return tips.TryGetValue(component, out settings) ? settings : null;
+        }
+
     }
 }

@@ -3,5 +3,18 @@ namespace Janus.Windows.Common
 {
     public class SuperTipSettings
     {
+        public string Text { get; set; }
+
+        public string HeaderText { get; set; }
+
+        public string FooterText { get; set; }
+
+        public System.Drawing.Image Image { get; set; }
+
+        public System.Drawing.Image HeaderImage { get; set; }
+
+        public System.Drawing.Image FooterImage { get; set; }
+
+        public ToolTipStyle ToolTipStyle { get; set; }
     }
 }

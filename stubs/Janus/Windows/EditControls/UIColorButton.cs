@@ -6,5 +6,11 @@ namespace Janus.Windows.EditControls
         public event System.EventHandler SelectedColorChanged;
         public event System.EventHandler MoreColorsButtonClick;
 
+        private readonly UIColorPicker colorPicker = new UIColorPicker();
+
+        /// <summary>The drop-down colour picker of the button (its events can be handled as ColorPicker.Event).</summary>
+        [System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)]
+        public UIColorPicker ColorPicker { get { return colorPicker; } }
+
     }
 }

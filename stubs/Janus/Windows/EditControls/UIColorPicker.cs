@@ -3,5 +3,12 @@ namespace Janus.Windows.EditControls
 {
     public class UIColorPicker : System.Windows.Forms.UserControl
     {
+        /// <summary>Raised when the user asks for more colours than the picker shows.</summary>
+        public event System.EventHandler MoreColorsButtonClick;
+
+        protected virtual void OnMoreColorsButtonClick(System.EventArgs e)
+        {
+            if (MoreColorsButtonClick != null) MoreColorsButtonClick(this, e);
+        }
     }
 }

@@ -6,5 +6,7 @@ namespace Janus.Windows.GridEX
     {
         public System.Drawing.Color BackColor { get; set; }
         public System.Drawing.Color ForeColor { get; set; }
+        public System.Drawing.Color BackColorGradient { get; set; }
+        public Appearance Appearance { get; set; }
     }
 }

@@ -5,5 +5,9 @@ namespace Janus.Windows.GridEX
     public class GridEXGroup
     {
         public GridEXTable Table { get; set; }
+
+        public GridEXColumn Column { get; set; }
+
+        public SortOrder SortOrder { get; set; }
     }
 }

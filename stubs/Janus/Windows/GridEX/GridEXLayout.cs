@@ -7,5 +7,8 @@ namespace Janus.Windows.GridEX
         public GridEXLayout()
         {
         }
+
+        /// <summary>The layout as the designer saved it, kept as set.</summary>
+        public string LayoutString { get; set; }
     }
 }

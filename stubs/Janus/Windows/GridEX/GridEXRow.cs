@@ -3,5 +3,9 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXRow
     {
+        /// <summary>The item of the data source the row shows (a DataRowView for a bound table); null for no row.</summary>
+        public object DataRow { get; internal set; }
+
+        public RowType RowType { get; internal set; }
     }
 }

@@ -3,5 +3,29 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXSelectedItemCollection
     {
+        private readonly System.Collections.Generic.List<GridEXSelectedItem> items = new System.Collections.Generic.List<GridEXSelectedItem>();
+
+        public GridEXSelectedItemCollection()
+        {
+        }
+
+        /// <summary>The grid's selected rows, or its current row when no whole row is selected.</summary>
+        internal GridEXSelectedItemCollection(GridEX grid)
+        {
+            foreach (System.Windows.Forms.DataGridViewRow row in grid.SelectedRows)
+                items.Insert(0, new GridEXSelectedItem(grid.RowOf(row)));
+            if (items.Count == 0 && grid.CurrentRow != null)
+                items.Add(new GridEXSelectedItem(grid.RowOf(grid.CurrentRow)));
+        }
+
+        public int Count
+        {
+            get { return items.Count; }
+        }
+
+        public GridEXSelectedItem this[int index]
+        {
+            get { return items[index]; }
+        }
     }
 }

@@ -9,7 +9,9 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXTable
     {
-        private readonly List<GridEXColumn> columns = new List<GridEXColumn>();
+        private readonly GridEXColumnCollection columns = new GridEXColumnCollection();
+        private readonly GridEXSortKeyCollection sortKeys = new GridEXSortKeyCollection();
+        private readonly GridEXGroupCollection groups = new GridEXGroupCollection();
         private readonly List<GridEXTable> childTables = new List<GridEXTable>();
         private PropertyDescriptor[] listAccessors = new PropertyDescriptor[0];
         private string key = "";
@@ -23,9 +25,44 @@ namespace Janus.Windows.GridEX
             set { key = value ?? ""; }
         }
 
-        public List<GridEXColumn> Columns
+        public GridEXColumnCollection Columns
         {
             get { return columns; }
+        }
+
+        /// <summary>The keys the table's rows are sorted by, first key first.</summary>
+        public GridEXSortKeyCollection SortKeys
+        {
+            get { return sortKeys; }
+        }
+
+        private GridEXFilterCondition filterCondition;
+
+        /// <summary>The condition the rows shown must meet; applied to the bound table's view as its row filter.</summary>
+        public GridEXFilterCondition FilterCondition
+        {
+            get { return filterCondition; }
+            set
+            {
+                filterCondition = value;
+                System.Data.DataView view = gridEX == null ? null : gridEX.BoundView();
+                if (view != null)
+                    view.RowFilter = value == null ? "" : value.ToRowFilter();
+            }
+        }
+
+        private readonly GridEXStoredFilterCollection storedFilters = new GridEXStoredFilterCollection();
+
+        /// <summary>The filters kept with the table.</summary>
+        public GridEXStoredFilterCollection StoredFilters
+        {
+            get { return storedFilters; }
+        }
+
+        /// <summary>The columns the table's rows are grouped by, outermost first.</summary>
+        public GridEXGroupCollection Groups
+        {
+            get { return groups; }
         }
 
         public List<GridEXTable> ChildTables
@@ -54,7 +91,7 @@ namespace Janus.Windows.GridEX
         {
             if (gridEX == null || gridEX.DataSource == null)
                 return PropertyDescriptorCollection.Empty;
-            return ListBindingHelper.GetListItemProperties(gridEX.DataSource, gridEX.DataMember, listAccessors);
+            return ListBindingHelper.GetListItemProperties(ListBindingHelper.GetList(gridEX.DataSource, gridEX.DataMember), listAccessors);
         }
 
         public void AddColumn(GridEXColumn column)
@@ -75,7 +112,7 @@ namespace Janus.Windows.GridEX
         {
             gridEX = grid;
             listAccessors = accessors;
-            foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(dataSource, dataMember, accessors))
+            foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(ListBindingHelper.GetList(dataSource, dataMember), accessors))
             {
                 if (typeof(IList).IsAssignableFrom(p.PropertyType))
                 {
@@ -93,6 +130,8 @@ namespace Janus.Windows.GridEX
                 {
                     GridEXColumn column = new GridEXColumn();
                     column.Key = p.Name;
+                    column.DataMember = p.Name;
+                    column.Caption = p.DisplayName;
                     column.Type = p.PropertyType;
                     AddColumn(column);
                 }

@@ -3,5 +3,20 @@ namespace Janus.Windows.GridEX.EditControls
 {
     public class NumericEditBox : System.Windows.Forms.TextBox
     {
+        public NumericEditFormatMask FormatMask { get; set; }
+
+        /// <summary>Aligns the text as the grid's TextAlignment names it (Near = left).</summary>
+        public TextAlignment TextAlignment
+        {
+            get { return TextAlign == System.Windows.Forms.HorizontalAlignment.Right ? TextAlignment.Far : TextAlign == System.Windows.Forms.HorizontalAlignment.Center ? TextAlignment.Center : TextAlignment.Near; }
+            set { TextAlign = value == TextAlignment.Far ? System.Windows.Forms.HorizontalAlignment.Right : value == TextAlignment.Center ? System.Windows.Forms.HorizontalAlignment.Center : System.Windows.Forms.HorizontalAlignment.Left; }
+        }
+
+        /// <summary>The number the text holds (0 when it holds none); setting it writes the text.</summary>
+        public object Value
+        {
+            get { decimal d; return decimal.TryParse(Text, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, out d) ? d : 0m; }
+            set { Text = value == null ? "" : System.Convert.ToString(value, System.Globalization.CultureInfo.CurrentCulture); }
+        }
     }
 }

@@ -3,5 +3,16 @@ namespace Janus.Windows.UI.CommandBars
 {
     public class CommandEventArgs : System.EventArgs
     {
+        public CommandEventArgs()
+        {
+        }
+
+        public CommandEventArgs(UICommand command)
+        {
+            Command = command;
+        }
+
+        /// <summary>The command clicked or changed.</summary>
+        public UICommand Command { get; private set; }
     }
 }

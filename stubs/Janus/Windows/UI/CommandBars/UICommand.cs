@@ -18,8 +18,100 @@ namespace Janus.Windows.UI.CommandBars
             Text = text;
         }
 
+        public UICommand(string key)
+        {
+            Key = key;
+        }
+
         public string Key { get; set; }
 
         public string Text { get; set; }
+
+        public string Name { get; set; }
+        public CommandType CommandType { get; set; }
+        public string CategoryName { get; set; }
+        public int ImageIndex { get; set; } = -1;
+        public System.Drawing.Image Image { get; set; }
+        public string ToolTipText { get; set; }
+        public bool IsChecked { get; set; }
+        public bool IsEnabled { get; set; } = true;
+        public System.Windows.Forms.Shortcut Shortcut { get; set; }
+        public FrequencyMode FrequencyMode { get; set; }
+        public CommandStyle CommandStyle { get; set; }
+        public Janus.Windows.UI.InheritableBoolean IsEditableControl { get; set; }
+        public int ControlWidth { get; set; }
+        public CommandMergeType MergeType { get; set; }
+        public System.Drawing.Color ImageReplaceableColor { get; set; }
+
+        /// <summary>The designer's checked state; True checks the command.</summary>
+        public Janus.Windows.UI.InheritableBoolean Checked
+        {
+            get { return IsChecked ? Janus.Windows.UI.InheritableBoolean.True : Janus.Windows.UI.InheritableBoolean.False; }
+            set { IsChecked = value == Janus.Windows.UI.InheritableBoolean.True; }
+        }
+
+        private readonly UICommandCollection commands = new UICommandCollection();
+
+        /// <summary>The commands of the command's drop-down (a menu).</summary>
+        public UICommandCollection Commands
+        {
+            get { return commands; }
+        }
+
+        private readonly UICommandStateStyles stateStyles = new UICommandStateStyles();
+
+        public UICommandStateStyles StateStyles
+        {
+            get { return stateStyles; }
+        }
+
+        /// <summary>The value of the command's control (combo box, font or colour picker).</summary>
+        public object ControlValue { get; set; }
+
+        /// <summary>The manager that raises the command's events.</summary>
+        internal UICommandManager Manager { get; set; }
+
+        private Janus.Windows.EditControls.UIComboBox comboBox;
+        private Janus.Windows.EditControls.UIFontPicker fontPicker;
+
+        /// <summary>The combo box of a ComboBoxCommand; picking an item sets ControlValue (the item's value).</summary>
+        public Janus.Windows.EditControls.UIComboBox GetUIComboBox()
+        {
+            if (comboBox == null)
+            {
+                comboBox = new Janus.Windows.EditControls.UIComboBox();
+                if (ControlWidth > 0) comboBox.Width = ControlWidth;
+                comboBox.SelectedIndexChanged += delegate
+                {
+                    Janus.Windows.EditControls.UIComboBoxItem item = comboBox.SelectedItem as Janus.Windows.EditControls.UIComboBoxItem;
+                    SetControlValue(item != null ? item.Value : comboBox.SelectedItem);
+                };
+            }
+            return comboBox;
+        }
+
+        /// <summary>The font picker of a FontPickerCommand; picking a family sets ControlValue (the FontFamily).</summary>
+        public Janus.Windows.EditControls.UIFontPicker GetUIFontPicker()
+        {
+            if (fontPicker == null)
+            {
+                fontPicker = new Janus.Windows.EditControls.UIFontPicker();
+                fontPicker.SelectedIndexChanged += delegate { SetControlValue(fontPicker.SelectedItem); };
+            }
+            return fontPicker;
+        }
+
+        private void SetControlValue(object value)
+        {
+            if (value == null) return;
+            ControlValue = value;
+            if (Manager != null) Manager.RaiseCommandControlValueChanged(this);
+        }
+
+        /// <summary>Raises Click, as a click on the command's button or menu item does.</summary>
+        internal void PerformClick()
+        {
+            if (Click != null) Click(this, new CommandEventArgs(this));
+        }
     }
 }

@@ -1,9 +1,107 @@
-// Stands in for Janus.Windows.UI.CommandBars.UICommandBar (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.UI.CommandBars.UICommandBar: a tool bar that shows its commands (buttons,
+// separators, the combo boxes and font pickers of the manager's commands of the same key); a click
+// raises the command's Click and the bar's CommandClick with the manager's command (a toggle flips its check).
+using System.Windows.Forms;
+
 namespace Janus.Windows.UI.CommandBars
 {
-    public class UICommandBar : System.Windows.Forms.ToolStrip
+    public class UICommandBar : System.Windows.Forms.ToolStrip, System.ComponentModel.ISupportInitialize
     {
         public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandClick;
 
+        private readonly UICommandCollection commands = new UICommandCollection();
+        private UICommandManager commandManager;
+
+        public UICommandBar()
+        {
+            commands.Changed += delegate { ShowCommands(); };
+        }
+
+        public UICommandCollection Commands { get { return commands; } }
+
+        public UICommandManager CommandManager
+        {
+            get { return commandManager; }
+            set { commandManager = value; ShowCommands(); }
+        }
+
+        public string Key { get; set; }
+        public View View { get; set; }
+        public CommandStyle CommandsStyle { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AllowClose { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AllowCustomize { get; set; }
+        public Janus.Windows.UI.InheritableBoolean LockCommandBar { get; set; }
+        public Janus.Windows.UI.InheritableBoolean ShowAddRemoveButton { get; set; }
+        public Janus.Windows.UI.InheritableBoolean ShowCustomizeButton { get; set; }
+        public new Janus.Windows.UI.InheritableBoolean ShowToolTips { get { return ShowItemToolTips ? Janus.Windows.UI.InheritableBoolean.True : Janus.Windows.UI.InheritableBoolean.False; } set { ShowItemToolTips = value != Janus.Windows.UI.InheritableBoolean.False; } }
+        public Janus.Windows.UI.InheritableBoolean UseThemes { get; set; }
+        public Janus.Windows.UI.InheritableBoolean Wrappable { get; set; }
+        public System.Drawing.Point FloatingLocation { get; set; }
+        public System.Drawing.Size FloatingSize { get; set; }
+        public bool FullRow { get; set; }
+        public int MergeRowOrder { get; set; }
+        public int RowIndex { get; set; }
+
+        private BarsDockStyle dockStyle = BarsDockStyle.Top;
+
+        /// <summary>The side the bar docks on: it moves to the manager's rebar of that side.</summary>
+        public BarsDockStyle DockStyle
+        {
+            get { return dockStyle; }
+            set
+            {
+                dockStyle = value;
+                if (commandManager == null) return;
+                UIRebar rebar = value == BarsDockStyle.Bottom ? commandManager.BottomRebar : value == BarsDockStyle.Left ? commandManager.LeftRebar : value == BarsDockStyle.Right ? commandManager.RightRebar : commandManager.TopRebar;
+                if (rebar != null && Parent != rebar)
+                    rebar.Controls.Add(this);
+            }
+        }
+
+        /// <summary>Shows the bar.</summary>
+        public void Open() { Visible = true; }
+
+        /// <summary>Hides the bar.</summary>
+        public void Close() { Visible = false; }
+
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(); ShowCommands(); }
+
+        private void ShowCommands()
+        {
+            Items.Clear();
+            foreach (UICommand barCommand in commands)
+            {
+                UICommand command = commandManager == null ? barCommand : commandManager.Resolve(barCommand);
+                if (barCommand.CommandType == CommandType.Separator || command.CommandType == CommandType.Separator)
+                    Items.Add(new ToolStripSeparator());
+                else if (command.CommandType == CommandType.ComboBoxCommand)
+                    Items.Add(new ToolStripControlHost(command.GetUIComboBox()));
+                else if (command.CommandType == CommandType.FontPickerCommand)
+                    Items.Add(new ToolStripControlHost(command.GetUIFontPicker()));
+                else
+                    Items.Add(Button(barCommand, command));
+            }
+        }
+
+        private ToolStripButton Button(UICommand barCommand, UICommand command)
+        {
+            ToolStripButton button = new ToolStripButton(command.Text) { Name = barCommand.Key, ToolTipText = command.ToolTipText, Checked = command.IsChecked };
+            if (command.Image != null)
+                button.Image = command.Image;
+            else if (ImageList != null && command.ImageIndex >= 0 && command.ImageIndex < ImageList.Images.Count)
+                button.Image = ImageList.Images[command.ImageIndex];
+            button.Click += delegate
+            {
+                if (commandManager != null)
+                    commandManager.RaiseCommandClick(command);
+                else if (command.CommandType == CommandType.ToggleButton)
+                    command.IsChecked = !command.IsChecked;
+                button.Checked = command.IsChecked;
+                barCommand.PerformClick();
+                if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
+            };
+            return button;
+        }
     }
 }

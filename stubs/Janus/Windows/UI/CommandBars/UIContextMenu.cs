@@ -1,9 +1,55 @@
-// Stands in for Janus.Windows.UI.CommandBars.UIContextMenu (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.UI.CommandBars.UIContextMenu: a context menu that shows its commands; a
+// click raises the command's Click and the menu's CommandClick with the manager's command.
+using System.Windows.Forms;
+
 namespace Janus.Windows.UI.CommandBars
 {
-    public class UIContextMenu : System.Windows.Forms.ContextMenuStrip
+    public class UIContextMenu : System.Windows.Forms.ContextMenuStrip, System.ComponentModel.ISupportInitialize
     {
         public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandClick;
 
+        private readonly UICommandCollection commands = new UICommandCollection();
+        private UICommandManager commandManager;
+
+        public UIContextMenu()
+        {
+            commands.Changed += delegate { ShowCommands(); };
+        }
+
+        public UICommandCollection Commands { get { return commands; } }
+
+        public UICommandManager CommandManager
+        {
+            get { return commandManager; }
+            set { commandManager = value; ShowCommands(); }
+        }
+
+        public string Key { get; set; }
+
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(); ShowCommands(); }
+
+        private void ShowCommands()
+        {
+            Items.Clear();
+            foreach (UICommand menuCommand in commands)
+            {
+                UICommand command = commandManager == null ? menuCommand : commandManager.Resolve(menuCommand);
+                if (menuCommand.CommandType == CommandType.Separator || command.CommandType == CommandType.Separator)
+                {
+                    Items.Add(new ToolStripSeparator());
+                    continue;
+                }
+                UICommand clicked = menuCommand;
+                ToolStripMenuItem item = new ToolStripMenuItem(command.Text) { Name = menuCommand.Key, Image = command.Image, ShortcutKeys = (Keys)command.Shortcut };
+                item.Click += delegate
+                {
+                    if (commandManager != null) commandManager.RaiseCommandClick(command);
+                    clicked.PerformClick();
+                    if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
+                };
+                Items.Add(item);
+            }
+        }
     }
 }

@@ -16,11 +16,36 @@ namespace Janus.Windows.UI.Dock
         public event PanelDragDropEventHandler PanelDrop;
         public event PanelActionCancelEventHandler PanelAutoHideChanging;
         public event PanelActionEventHandler PanelAutoHideChanged;
+        /// <summary>Raised when a panel of the manager becomes the active one.</summary>
+        public event PanelActionEventHandler PanelActivated;
 
         /// <summary>The top-level panels (and groups) of the manager.</summary>
         public UIPanelCollection Panels
         {
             get { return panels; }
+        }
+
+        private readonly PanelSettings defaultPanelSettings = new PanelSettings();
+
+        /// <summary>The settings the manager gives its panels.</summary>
+        public PanelSettings DefaultPanelSettings
+        {
+            get { return defaultPanelSettings; }
+        }
+
+        /// <summary>The layout in use; none until one is made current.</summary>
+        public UIPanelLayout CurrentLayout { get; set; }
+
+        /// <summary>Writes the panels' state to the stream (XML).</summary>
+        public void SaveLayoutFile(System.IO.Stream stream)
+        {
+            UIPanelLayoutFile.Save(panels, stream);
+        }
+
+        /// <summary>Applies a layout written by SaveLayoutFile to the panels.</summary>
+        public void LoadLayoutFile(System.IO.Stream stream)
+        {
+            UIPanelLayoutFile.Load(panels, stream);
         }
 
         /// <summary>The control the panels dock on.</summary>

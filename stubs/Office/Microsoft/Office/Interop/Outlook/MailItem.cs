@@ -10,6 +10,21 @@ namespace Microsoft.Office.Interop.Outlook
         public string Subject { get; set; }
         public string Body { get; set; }
         public OlBodyFormat BodyFormat { get; set; }
+        public string BCC { get; set; }
+        public string HTMLBody { get; set; }
+        public Attachments Attachments { get; } = new Attachments();
+
+        /// <summary>True once Send was called.</summary>
+        public bool Sent { get; private set; }
+
+        /// <summary>The messages sent through the stand-in, in order (there is no mail server behind it).</summary>
+        public static System.Collections.Generic.List<MailItem> SentItems { get; } = new System.Collections.Generic.List<MailItem>();
+
+        public void Send()
+        {
+            Sent = true;
+            lock (SentItems) SentItems.Add(this);
+        }
 
         public void Display()
         {

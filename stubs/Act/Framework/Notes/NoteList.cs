@@ -1,0 +1,19 @@
+// Stand-in for Act.Framework.Notes.NoteList: a list of notes (a lookup's result).
+using System.Collections;
+using System.Collections.Generic;
+
+namespace Act.Framework.Notes
+{
+    public class NoteList : IEnumerable
+    {
+        internal readonly List<Note> Items;
+
+        internal NoteList(IEnumerable<Note> notes) { Items = new List<Note>(notes); }
+
+        public int Count { get { return Items.Count; } }
+
+        public Note this[int index] { get { return Items[index]; } }
+
+        public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }
+    }
+}

@@ -1,0 +1,68 @@
+// Stands in for Act.Framework.Notes.NoteManager (ActFramework.Notes): the notes of the database. A note is a row of
+// the Note table of the data file: its text, display date, type, the contacts, groups and companies it is attached
+// to, who made it and who manages it.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Data;
+
+namespace Act.Framework.Notes
+{
+    public class NoteManager
+    {
+        internal const string Table = "Note";
+        private readonly ActFramework framework;
+
+        internal NoteManager(ActFramework framework)
+        {
+            this.framework = framework;
+            DataStore store = framework.Store;
+            if (store.Table(Table) != null) return;
+            DataTable t = store.Data.Tables.Add(Table);
+            t.Columns.Add("ID", typeof(Guid));
+            t.Columns.Add("Text");
+            t.Columns.Add("DisplayDate", typeof(DateTime));
+            t.Columns.Add("NoteTypeID", typeof(int));
+            t.Columns.Add("IsPrivate", typeof(bool));
+            t.Columns.Add("CreatedByID", typeof(Guid));
+            t.Columns.Add("ManagerID", typeof(Guid));
+            t.Columns.Add("ContactIDs");
+            t.Columns.Add("GroupIDs");
+            t.Columns.Add("CompanyIDs");
+            // The data file is read again for the notes: the table exists only now.
+            DataSet file = new DataSet("ActDatabase");
+            file.Tables.Add(t.Clone());
+            if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
+            foreach (DataRow r in file.Tables[Table].Rows) t.ImportRow(r);
+            t.AcceptChanges();
+        }
+
+        /// <summary>Writes a new note attached to the contacts, groups and companies given.</summary>
+        public Note CreateNote(NoteType noteType, string noteText, DateTime displayDate, bool isPrivate,
+            Act.Framework.Contacts.ContactList contacts, Act.Framework.Groups.GroupList groups, Act.Framework.Companies.CompanyList companies,
+            Act.Framework.SupplementalFiles.Attachment attachment, Guid createdByContactID, Guid managerContactID)
+        {
+            Record r = new Record(framework.Store, Table, null);
+            r.Set("Text", noteText);
+            r.Set("DisplayDate", displayDate);
+            r.Set("NoteTypeID", noteType == null ? (int)SystemNoteType.Note : noteType.ID);
+            r.Set("IsPrivate", isPrivate);
+            r.Set("CreatedByID", createdByContactID);
+            r.Set("ManagerID", managerContactID);
+            r.Set("ContactIDs", IDs(contacts));
+            r.Set("GroupIDs", IDs(groups));
+            r.Set("CompanyIDs", IDs(companies));
+            r.Update();
+            return new Note(r);
+        }
+
+        private static string IDs(IEnumerable records)
+        {
+            List<string> ids = new List<string>();
+            if (records != null)
+                foreach (Act.Framework.MutableEntities.MutableEntity e in records)
+                    if (e != null) ids.Add(e.ID.ToString());
+            return string.Join(",", ids.ToArray());
+        }
+    }
+}

@@ -1,0 +1,12 @@
+// Stands in for Act.Framework.Notes.NoteType: the type of a note (a system note type here).
+namespace Act.Framework.Notes
+{
+    public class NoteType
+    {
+        public NoteType(SystemNoteType systemType) { SystemType = systemType; }
+        public SystemNoteType SystemType { get; private set; }
+        public int ID { get { return (int)SystemType; } }
+        public string Name { get { return SystemType.ToString(); } }
+        public override string ToString() { return Name; }
+    }
+}

@@ -1,0 +1,5 @@
+// Stands in for Act.Framework.Notes.SystemNoteType (outside code that can't be had): the note types ACT! defines itself.
+namespace Act.Framework.Notes
+{
+    public enum SystemNoteType { Note = 100 }
+}

@@ -1,0 +1,7 @@
+// Stands in for ActiveDatabaseSoftware.ActiveQueryBuilder.MSSQLSyntaxProvider (outside code that can't be had): the SQL Server dialect of the query builder.
+namespace ActiveDatabaseSoftware.ActiveQueryBuilder
+{
+    public class MSSQLSyntaxProvider : System.ComponentModel.Component
+    {
+    }
+}

@@ -1,0 +1,8 @@
+// Stands in for ActiveDatabaseSoftware.ActiveQueryBuilder.OLEDBMetadataProvider (outside code that can't be had): reads the database's metadata through an OLE DB connection.
+namespace ActiveDatabaseSoftware.ActiveQueryBuilder
+{
+    public class OLEDBMetadataProvider : System.ComponentModel.Component
+    {
+        public System.Data.OleDb.OleDbConnection Connection { get; set; }
+    }
+}

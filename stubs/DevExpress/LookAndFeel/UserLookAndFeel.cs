@@ -1,0 +1,9 @@
+// Stands in for DevExpress.LookAndFeel.UserLookAndFeel (outside code that can't be had): a control's own paint style.
+namespace DevExpress.LookAndFeel
+{
+    public class UserLookAndFeel
+    {
+        public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
+        public bool UseDefaultLookAndFeel { get; set; } = true;
+    }
+}

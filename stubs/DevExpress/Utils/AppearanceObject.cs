@@ -1,0 +1,34 @@
+// Stands in for DevExpress.Utils.AppearanceObject (outside code that can't be had): the colours and font an editor
+// draws with; setting one marks it in use, as DevExpress does.
+namespace DevExpress.Utils
+{
+    public class AppearanceObject
+    {
+        private System.Drawing.Color backColor = System.Drawing.Color.Empty;
+        private System.Drawing.Color foreColor = System.Drawing.Color.Empty;
+        private System.Drawing.Font font;
+
+        public AppearanceOptions Options { get; } = new AppearanceOptions();
+
+        public System.Drawing.Color BackColor
+        {
+            get { return backColor; }
+            set { backColor = value; Options.UseBackColor = !value.IsEmpty; }
+        }
+
+        /// <summary>The second colour of a gradient fill.</summary>
+        public System.Drawing.Color BackColor2 { get; set; }
+
+        public System.Drawing.Color ForeColor
+        {
+            get { return foreColor; }
+            set { foreColor = value; Options.UseForeColor = !value.IsEmpty; }
+        }
+
+        public System.Drawing.Font Font
+        {
+            get { return font; }
+            set { font = value; Options.UseFont = value != null; }
+        }
+    }
+}

@@ -1,0 +1,9 @@
+// Stands in for DevExpress.XtraBars.BarButtonGroup (outside code that can't be had): a bar item that keeps its caption and raises ItemClick.
+namespace DevExpress.XtraBars
+{
+    public class BarButtonGroup
+    {
+        public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
+        public string Caption { get; set; }
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraBars.Docking2010.Views.Tabbed.TabbedView (outside code that can't be had): the tabbed view of a document manager.
+namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
+{
+    public class TabbedView : System.ComponentModel.Component
+    {
+    }
+}

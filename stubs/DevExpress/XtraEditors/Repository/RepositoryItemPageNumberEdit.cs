@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraEditors.Repository.RepositoryItemPageNumberEdit (outside code that can't be had): the in-place editor settings that a bar edit item names.
+namespace DevExpress.XtraEditors.Repository
+{
+    public class RepositoryItemPageNumberEdit
+    {
+    }
+}

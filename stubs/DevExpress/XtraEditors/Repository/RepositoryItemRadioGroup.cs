@@ -1,0 +1,21 @@
+// Stands in for DevExpress.XtraEditors.Repository.RepositoryItemRadioGroup: a RadioGroup's settings, its
+// choices and the number of columns they are laid out in.
+namespace DevExpress.XtraEditors.Repository
+{
+    public class RepositoryItemRadioGroup : System.ComponentModel.ISupportInitialize
+    {
+        private readonly DevExpress.XtraEditors.Controls.RadioGroupItemCollection items = new DevExpress.XtraEditors.Controls.RadioGroupItemCollection();
+
+        public DevExpress.XtraEditors.Controls.RadioGroupItemCollection Items
+        {
+            get { return items; }
+        }
+
+        /// <summary>The columns the choices are laid out in; 0 puts them all on one row.</summary>
+        public int Columns { get; set; }
+
+        public void BeginInit() { }
+
+        public void EndInit() { }
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraPdfViewer.Bars.PdfZoom400CheckItem (outside code that can't be had): a command item of the PDF viewer's ribbon, a bar item.
+namespace DevExpress.XtraPdfViewer.Bars
+{
+    public class PdfZoom400CheckItem : DevExpress.XtraBars.BarButtonItem
+    {
+    }
+}

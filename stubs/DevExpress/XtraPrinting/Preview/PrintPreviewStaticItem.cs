@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraPrinting.Preview.PrintPreviewStaticItem (outside code that can't be had): a status item of the print preview.
+namespace DevExpress.XtraPrinting.Preview
+{
+    public class PrintPreviewStaticItem : DevExpress.XtraBars.BarStaticItem
+    {
+    }
+}

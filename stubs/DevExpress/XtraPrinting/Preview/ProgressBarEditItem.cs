@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraPrinting.Preview.ProgressBarEditItem (outside code that can't be had): the print preview's progress bar.
+namespace DevExpress.XtraPrinting.Preview
+{
+    public class ProgressBarEditItem : DevExpress.XtraBars.BarEditItem
+    {
+    }
+}

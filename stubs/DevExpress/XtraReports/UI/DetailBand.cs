@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraReports.UI.DetailBand (outside code that can't be had): the band printed once per data row.
+namespace DevExpress.XtraReports.UI
+{
+    public class DetailBand : Band
+    {
+    }
+}

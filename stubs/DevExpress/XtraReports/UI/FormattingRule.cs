@@ -1,0 +1,9 @@
+// Stands in for DevExpress.XtraReports.UI.FormattingRule (outside code that can't be had): a rule that changes a control's look when its condition holds.
+namespace DevExpress.XtraReports.UI
+{
+    public class FormattingRule : System.ComponentModel.Component
+    {
+        public string Name { get; set; }
+        public string Condition { get; set; }
+    }
+}

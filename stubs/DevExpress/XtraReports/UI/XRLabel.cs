@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraReports.UI.XRLabel (outside code that can't be had): a text label of a report.
+namespace DevExpress.XtraReports.UI
+{
+    public class XRLabel : XRControl
+    {
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraReports.UserDesigner.DesignRepositoryItemComboBox (outside code that can't be had): the designer's combo box editor settings.
+namespace DevExpress.XtraReports.UserDesigner
+{
+    public class DesignRepositoryItemComboBox
+    {
+    }
+}

@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraReports.UserDesigner.RecentlyUsedItemsComboBox (outside code that can't be had): the designer's font list editor settings.
+namespace DevExpress.XtraReports.UserDesigner
+{
+    public class RecentlyUsedItemsComboBox
+    {
+    }
+}

@@ -1,0 +1,9 @@
+// Stands in for Janus.Windows.Common.ToolTipStyle: how a super tip is drawn.
+namespace Janus.Windows.Common
+{
+    public enum ToolTipStyle
+    {
+        Standard,
+        Balloon
+    }
+}

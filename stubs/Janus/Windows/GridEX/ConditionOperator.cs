@@ -1,0 +1,11 @@
+// Stands in for Janus.Windows.GridEX.ConditionOperator: how a filter condition compares a column with its value.
+namespace Janus.Windows.GridEX
+{
+    public enum ConditionOperator
+    {
+        Equal,
+        NotEqual,
+        Contains,
+        BeginsWith
+    }
+}

@@ -1,0 +1,11 @@
+// Stands in for Janus.Windows.GridEX.GroupTotals: when a grid shows the totals of its groups.
+namespace Janus.Windows.GridEX
+{
+    public enum GroupTotals
+    {
+        Default,
+        Never,
+        Always,
+        ExpandedGroup
+    }
+}

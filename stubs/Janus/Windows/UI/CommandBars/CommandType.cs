@@ -1,0 +1,13 @@
+// Stands in for Janus.Windows.UI.CommandBars.CommandType: what a command is in its bar.
+namespace Janus.Windows.UI.CommandBars
+{
+    public enum CommandType
+    {
+        Command,
+        Separator,
+        ToggleButton,
+        ComboBoxCommand,
+        FontPickerCommand,
+        ColorPickerCommand
+    }
+}

@@ -1,0 +1,15 @@
+// Stands in for Janus.Windows.UI.Dock.PanelSettings: the settings a UIPanelManager gives its panels
+// (DefaultPanelSettings); kept as set.
+namespace Janus.Windows.UI.Dock
+{
+    public class PanelSettings
+    {
+        public CaptionDoubleClickAction CaptionDoubleClickAction { get; set; } = CaptionDoubleClickAction.Maximize;
+
+        public bool CloseButtonVisible { get; set; } = true;
+
+        public bool AutoHideButtonVisible { get; set; } = true;
+
+        public TabDisplayMode AutoHideTabDisplay { get; set; } = TabDisplayMode.ImageAndText;
+    }
+}

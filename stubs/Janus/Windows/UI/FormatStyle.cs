@@ -1,0 +1,11 @@
+// Stands in for Janus.Windows.UI.FormatStyle: the font settings of a command in one state, kept as set.
+namespace Janus.Windows.UI
+{
+    public class FormatStyle
+    {
+        public TriState FontBold { get; set; }
+        public TriState FontItalic { get; set; }
+        public TriState FontUnderline { get; set; }
+        public TriState FontStrikeout { get; set; }
+    }
+}

@@ -1,0 +1,11 @@
+// Stands in for Janus.Windows.UI.OfficeColorScheme: the colour scheme of the Office 2003 style.
+namespace Janus.Windows.UI
+{
+    public enum OfficeColorScheme
+    {
+        Blue,
+        Silver,
+        Black,
+        Custom
+    }
+}

@@ -1,0 +1,37 @@
+Imports System.Windows.Forms
+Imports Gallanex.Common.Toolkit
+Imports Xunit
+
+Public Class MacroTests
+
+    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' The macro form: Record starts a recording, what is typed into the form is recorded, Stop
+    ''' (the same button) ends it; Play repeats the recorded steps on the form.
+    ''' </summary>
+    <Fact>
+    Public Sub RecordedTypingIsPlayedBack()
+        Using form As New FormMacro()
+            form.Show()
+            Application.DoEvents()
+            Dim record = Find(Of Button)(form, "btnRecord")
+            Dim text1 = Find(Of TextBox)(form, "TextBox1")
+
+            record.PerformClick()
+            Assert.Equal("Stop", record.Text)
+            text1.Text = "Hello"
+            text1.Text = "Hello macro"
+            record.PerformClick()
+            Assert.Equal("Record", record.Text)
+
+            text1.Text = ""
+            Find(Of Button)(form, "btnPlay").PerformClick()
+
+            Assert.Equal("Hello macro", text1.Text)
+            form.Close()
+        End Using
+    End Sub
+End Class
