@@ -31,6 +31,11 @@ Public Class usrPanelNavBarV2
 
     Public Event BtnPrintClick As EventHandler
     Public Event BtnDesignerClick As EventHandler
+    ' The edit forms handle these three; the bar raises them for commands keyed mnuActivity, mnuNote
+    ' and mnuHistory (added to the bar by customizing it; the designed bar has none).
+    Public Event BtnActivityClick As EventHandler
+    Public Event BtnNoteClick As EventHandler
+    Public Event BtnHistoryClick As EventHandler
     Public Event LayoutDropDownChanged As LayoutFileNameHandler
     ''' <summary>
     ''' This nested delegate hides System.EventHandler inside the class, and every button event
@@ -451,6 +456,12 @@ Public Class usrPanelNavBarV2
                 RaiseEvent BtnOpenParentClick(sender, e)
             Case Me.mnuDesigner.Key.ToString
                 RaiseEvent BtnDesignerClick(sender, e)
+            Case "mnuActivity"
+                RaiseEvent BtnActivityClick(sender, e)
+            Case "mnuNote"
+                RaiseEvent BtnNoteClick(sender, e)
+            Case "mnuHistory"
+                RaiseEvent BtnHistoryClick(sender, e)
         End Select
     End Sub
     ''' <summary>

@@ -41,7 +41,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
     Private WithEvents _EntityBindingSource As BindingSource
     Private _EntityName As String = String.Empty
     Private _EntityDescriptor As CustomEntityDescriptor
-    Private _EntityGridEx As GridEX
+    Private _EntityGridEx As Janus.Windows.GridEX.GridEX
     Private _ParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
     Private _ParentEntityItem As CustomSubEntityGallanex = Nothing
     Private _ACTTable As String = String.Empty

@@ -394,7 +394,7 @@ Public Class Users
 			' Create a dialog box to select users
 			Dim frmSGC As New frmSelectGroupCompany(HostFramework, sEntityName)
 			frmSGC.SelectedUsers = cContactList
-			frmSGC.SelectedEntityType = frmSelectGroupCompany.EntityType.User
+			frmSGC.SelectedEntityType = frmSelectGroupCompany.EntityType.Users
 
 			' Display a modal dialog.
 			If frmSGC.ShowDialog = Windows.Forms.DialogResult.OK Then Return frmSGC.SelectedUsers

@@ -27,7 +27,7 @@ Partial Public Class Contacts
                     ' The Tag's type is checked through TypeDescriptor first. The late-bound
                     ' read of ACTFieldType below only runs when the property exists, and other
                     ' tags get a String column.
-                    If (ComponentModel.TypeDescriptor.GetProperties(cColumn.Tag)("ACTFieldType") IsNot Nothing) Then
+                    If (System.ComponentModel.TypeDescriptor.GetProperties(cColumn.Tag)("ACTFieldType") IsNot Nothing) Then
                         ' Late-bound access on Tag needs Option Strict Off. The codes map to
                         ' .NET type names. Codes not listed here become String.
                         Select Case (cColumn.Tag).ACTFieldType
@@ -319,8 +319,8 @@ Partial Public Class Contacts
 
             ' The contacts listed in the picker are sorted by last name, then first name.
             Dim mSortCriteria() As Act.Shared.Collections.SortCriteria = New Act.Shared.Collections.SortCriteria() { _
-                                                                                New Act.Shared.Collections.SortCriteria(oFD, ComponentModel.ListSortDirection.Ascending), _
-                                                                                New Act.Shared.Collections.SortCriteria(oFD2, ComponentModel.ListSortDirection.Ascending)}
+                                                                                New Act.Shared.Collections.SortCriteria(oFD, System.ComponentModel.ListSortDirection.Ascending), _
+                                                                                New Act.Shared.Collections.SortCriteria(oFD2, System.ComponentModel.ListSortDirection.Ascending)}
 
             Dim oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
             ' The extra list columns are added when the dialog activates, because the list
@@ -351,8 +351,8 @@ Partial Public Class Contacts
             Dim oFD2 As Act.Framework.Contacts.ContactFieldDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
 
             Dim mSortCriteria() As Act.Shared.Collections.SortCriteria = New Act.Shared.Collections.SortCriteria() { _
-                                                                                New Act.Shared.Collections.SortCriteria(oFD, ComponentModel.ListSortDirection.Ascending), _
-                                                                                New Act.Shared.Collections.SortCriteria(oFD2, ComponentModel.ListSortDirection.Ascending)}
+                                                                                New Act.Shared.Collections.SortCriteria(oFD, System.ComponentModel.ListSortDirection.Ascending), _
+                                                                                New Act.Shared.Collections.SortCriteria(oFD2, System.ComponentModel.ListSortDirection.Ascending)}
 
             Dim oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
             AddHandler oform.Activated, AddressOf oformPicker_Activated

@@ -76,7 +76,7 @@ Public Class frmSubEntityItemEditGallanexOpps
 
     Private _EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
     Private _EntityDescriptor As CustomEntityDescriptor
-    Private _EntityGridEx As GridEX
+    Private _EntityGridEx As Janus.Windows.GridEX.GridEX
     Private _ParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
     Private _ParentEntityItem As CustomSubEntityGallanex = Nothing
     Private _ACTTable As String = String.Empty
@@ -156,7 +156,7 @@ Public Class frmSubEntityItemEditGallanexOpps
         ' read EntityBindingSource.Current then throw.
         Me.EntityBindingSource = Nothing
     End Sub
-    Public Function GetEntityGridEx() As GridEX
+    Public Function GetEntityGridEx() As Janus.Windows.GridEX.GridEX
         GetEntityGridEx = _EntityGridEx
     End Function
     Public Function GetParentEntityManager() As CustomSubEntityManager(Of CustomSubEntityGallanex)
@@ -222,11 +222,11 @@ Public Class frmSubEntityItemEditGallanexOpps
             _NeedToRefreshList = Value
         End Set
     End Property
-    Private Property EntityGridEx() As GridEX
+    Private Property EntityGridEx() As Janus.Windows.GridEX.GridEX
         Get
             Return _EntityGridEx
         End Get
-        Set(ByVal value As GridEX)
+        Set(ByVal value As Janus.Windows.GridEX.GridEX)
             _EntityGridEx = value
         End Set
     End Property
@@ -379,7 +379,7 @@ Public Class frmSubEntityItemEditGallanexOpps
                    ByVal cEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), _
                    ByVal cBindingSource As BindingSource, ByVal cSubEntityItem As CustomSubEntityGallanex, _
                    ByVal cParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), _
-                   ByVal cParentEntityItem As CustomSubEntityGallanex, ByVal cEntityGridEx As GridEX, ByVal Preferences_Entity As Preferences_View, ByVal Preferences As Preferences_Impact, ByVal CurrentLayoutFileName As String)
+                   ByVal cParentEntityItem As CustomSubEntityGallanex, ByVal cEntityGridEx As Janus.Windows.GridEX.GridEX, ByVal Preferences_Entity As Preferences_View, ByVal Preferences As Preferences_Impact, ByVal CurrentLayoutFileName As String)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()

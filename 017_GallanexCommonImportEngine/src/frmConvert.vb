@@ -65,10 +65,10 @@ Public Class frmConvert
 
       ' A new progress form is built for each run, so values left over from an earlier run do not
       ' carry into this one.
-      Me.oProgressBarDual = New frmProgressBarDual()
+      Me.oProgressBarDual = New frmProgressBarDualwithTitle()
       Me.oProgressBarDual.ProgressBar1.Maximum = gridexParentChild.RowCount
       Me.oProgressBarDual.Text = "Upgrading custom tables"
-      Me.oProgressBarDual.lblBottom.Text = "Locating children"
+      Me.oProgressBarDual.lbl2.Text = "Locating children"
       Me.oProgressBarDual.ProgressBar1.Value = 0
       ' The progress form is shown modeless and owned by this dialog; DoEvents lets it paint
       ' before the loop starts.
@@ -88,7 +88,7 @@ Public Class frmConvert
         Me.oProgressBarDual.ProgressBar1.PerformStep()
         ' A null ParentTable or ChildTable cell throws here; the outer handler logs it, and the
         ' remaining rows and the summary message are skipped.
-        Me.oProgressBarDual.lblBottom.Text = Gallanex.Common.Utilities.Strings.ProperCase(grdRow.Cells("ParentTable").Value.ToString) & " / " & Gallanex.Common.Utilities.Strings.ProperCase(grdRow.Cells("ChildTable").Value.ToString)
+        Me.oProgressBarDual.lbl2.Text = Gallanex.Common.Utilities.Strings.ProperCase(grdRow.Cells("ParentTable").Value.ToString) & " / " & Gallanex.Common.Utilities.Strings.ProperCase(grdRow.Cells("ChildTable").Value.ToString)
         Application.DoEvents()
         ' Every grid row waits half a second, checked or not; 20 rows add 10 seconds.
         Threading.Thread.Sleep(500)
@@ -130,7 +130,7 @@ Public Class frmConvert
 
       ' Get custom table.
       Dim dr As CustomEntityDescriptor = Nothing
-      dr = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, ChildTable)
+      dr = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, ChildTable)
 
       If (dr Is Nothing = False) Then
 
@@ -143,21 +143,21 @@ Public Class frmConvert
         ' The second bar is reset for each child table, so it shows progress within the current
         ' table only.
         oProgressBarDual.ProgressBar2.Maximum = lstChild.Count
-        oProgressBarDual.lblBottom.Text = ParentTable & " / " & ChildTable
+        oProgressBarDual.lbl2.Text = ParentTable & " / " & ChildTable
         oProgressBarDual.Invalidate()
         Application.DoEvents()
 
-        Dim fdParentField As CustomEntityFieldDescriptor = CType(CustomSubEntity.GetFieldDescriptorByANYString(ParentField, msm), CustomEntityFieldDescriptor)
+        Dim fdParentField As CustomEntityFieldDescriptor = CType(Classes.CustomSubEntity.GetFieldDescriptorByANYString(ParentField, msm), CustomEntityFieldDescriptor)
 
         ' Parent entity ID field
         Dim fdParentEntityID As CustomEntityFieldDescriptor
         ' Both target fields are found by name; if either is missing, SetValue fails inside the
         ' per-record handler and every record is logged.
-        fdParentEntityID = CType(CustomSubEntity.GetFieldDescriptorByANYString("ParentEntityID", msm), CustomEntityFieldDescriptor)
+        fdParentEntityID = CType(Classes.CustomSubEntity.GetFieldDescriptorByANYString("ParentEntityID", msm), CustomEntityFieldDescriptor)
 
         ' Set parent/child field
         Dim fdParentEntityName As CustomEntityFieldDescriptor
-        fdParentEntityName = CType(CustomSubEntity.GetFieldDescriptorByANYString("ParentEntityName", msm), CustomEntityFieldDescriptor)
+        fdParentEntityName = CType(Classes.CustomSubEntity.GetFieldDescriptorByANYString("ParentEntityName", msm), CustomEntityFieldDescriptor)
 
         For Each sub1 As CustomSubEntityGallanex In lstChild
 
@@ -223,7 +223,7 @@ Public Class frmConvert
           gridexParentChild.RootTable.Columns("ParentField").ValueList.Clear()
 
           Dim dr As CustomEntityDescriptor = Nothing
-          dr = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, strTable)
+          dr = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, strTable)
 
           If (dr Is Nothing = False) Then
 
@@ -363,7 +363,7 @@ Public Class frmConvert
   Private HostFramework As ActFramework
   Private Preferences As Preferences_Impact
   Private tl_dt As DataTable
-  Private oProgressBarDual As New frmProgressBarDual
+  Private oProgressBarDual As New frmProgressBarDualwithTitle
 
 #End Region
 

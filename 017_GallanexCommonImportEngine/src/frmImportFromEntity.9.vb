@@ -9,7 +9,7 @@ Imports Gallanex.Common.Classes
 
 Imports Gallanex.Common.Data
 Imports Gallanex.Common.Utilities
-
+Imports Gallanex.Common.Utilities.Strings
 
 Imports Act.Shared
 

@@ -52,13 +52,10 @@ Partial Public Class UsrViewCalendar
     ''' the field is replaced or set to Nothing. Creating a schedule without storing it here leaves
     ''' its events unhandled.
     ''' </summary>
-    Friend WithEvents Schedule1 As Janus.Windows.Schedule.Schedule
-    Friend WithEvents ScheduleDayView As Janus.Windows.Schedule.Schedule
     ''' <summary>
     ''' Same WithEvents rule as the schedules: the timeline's handlers follow whatever instance this
     ''' field holds.
     ''' </summary>
-    Friend WithEvents Timeline As usrTimeLine
 
 #End Region
 
@@ -74,8 +71,6 @@ Partial Public Class UsrViewCalendar
     ''' The three preference objects have different types and are held separately. Saving one does
     ''' not save the others.
     ''' </summary>
-    Friend PreferencesCVP As Preferences_Calendar
-    Friend Preferences As Preferences_Impact
     Friend PreferencesEntityExtended As Preferences_View
 
 #End Region
@@ -86,7 +81,6 @@ Partial Public Class UsrViewCalendar
     ''' WithEvents on a single command field means only the command currently stored here raises
     ''' handled events. Any other team commands created alongside it do not.
     ''' </summary>
-    Friend WithEvents BaseTeamCommand As Janus.Windows.UI.CommandBars.UICommand
 
 #End Region
 
@@ -105,7 +99,6 @@ Partial Public Class UsrViewCalendar
     Friend AryColorRules As ArrayList
     Friend AryDatesRange As ArrayList
 
-    Private sContactsDisplayOrder As String
 
 #End Region
 
@@ -118,7 +111,6 @@ Partial Public Class UsrViewCalendar
     ''' only through AddHandler.
     ''' </summary>
     Friend usrGridExSchedule As usrGridExSchedule
-    Friend usrViewTaskList As UsrViewTaskList
     Friend usrPowerNotes As usrPowerNotes
 
     ''' <summary>

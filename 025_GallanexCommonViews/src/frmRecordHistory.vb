@@ -847,10 +847,10 @@ Public Class frmRecordHistory
                 ' Holding Ctrl+Alt forces the standard dialog regardless of the configured edit
                 ' style.
                 If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                    schTicklerEditStyle = Gallanex.Common.Classes.Activities.EditStyle.noEditCustoms
+                    schTicklerEditStyle = Gallanex.Common.Classes.Activities.EditStyle.ACT
                 End If
 
-                If schTicklerEditStyle = Gallanex.Common.Classes.Activities.EditStyle.noEditCustoms Then
+                If schTicklerEditStyle = Gallanex.Common.Classes.Activities.EditStyle.ACT Then
                     'Show the standard Schedule Activity dialog.
                     Me.HostApplication.UIActivityManager.ScheduleNewActivity(Me.HostFramework.Activities.GetActivityType(0))
                 Else

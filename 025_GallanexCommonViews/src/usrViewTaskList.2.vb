@@ -356,7 +356,7 @@ Partial Public Class UsrViewTaskList
 	Dim oDSTasksAvailUsers As New Rules
 	Dim oDSTasksOptions As New Rules
 
-	Dim odsTypesEditForms As New Rules
+	Friend odsTypesEditForms As New Rules
 	Dim odsTypesProjects As New Rules
 
 	Public dtGridExChild As New DataTable("GridEXChild")
@@ -369,11 +369,11 @@ Partial Public Class UsrViewTaskList
 	Dim FieldChooserX As Integer = -1
 	Dim FieldChooserY As Integer = -1
 
-	Private usrGridEXActivities As usrGridEXActivities = Nothing
+	Friend usrGridEXActivities As usrGridEXActivities = Nothing
 
 	Private PreferencesTLP As Classes.Preferences_TaskList = Nothing
 
-	Dim SkipRefresh As Boolean = False
+	Friend SkipRefresh As Boolean = False
 	Dim BindSelectors As Boolean = True
 	Dim TaskListLastRefreshTime As Integer = 0
 	Dim TaskListShowProgressBarTime As Integer = 2

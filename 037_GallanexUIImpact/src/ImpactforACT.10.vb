@@ -298,7 +298,7 @@ Partial Public Class ImpactforACT
                     ' "<database>.MasterSwitch.Gallanex.UI.iCustomView_Projects", and it must equal
                     ' "TRUE" in any case.
                     If Preferences.GetValue(Preferences.CurrentDatabaseName & ".MasterSwitch." & "Gallanex.UI.iCustomView" & "_" + row("Name")).ToString().ToUpper() = "TRUE" Then
-                        objEntity = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, CType(row("Name"), String))
+                        objEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, CType(row("Name"), String))
                         If Not objEntity Is Nothing Then
 
                             'Get the Subentity Manager to work with 

@@ -215,7 +215,7 @@ Partial Public Class ImpactforACT
                                         groupNewView.Settings.AppearancesSmall.ActiveAppearance.Image = NewCustomViewImage
                                         groupNewView.Settings.AppearancesSmall.HeaderAppearance.Image = NewCustomViewImage
                                         groupNewView.Settings.AppearancesLarge.HeaderAppearance.Image = NewCustomViewImage
-                                        Dim objClass As New Objects.ObjectNamed(groupNewView.Key, groupNewView.Text)
+                                        Dim objClass As New Gallanex.Common.Classes.Objects.ObjectNamed(groupNewView.Key, groupNewView.Text)
                                         groupNewView.Tag = objClass
                                         If Not Me.UltraExplorerBar Is Nothing Then
                                             ' Group keys must be unique in the Groups collection,
@@ -255,7 +255,7 @@ Partial Public Class ImpactforACT
                                     groupNewView.Settings.AppearancesSmall.ActiveAppearance.Image = NewCustomViewImage
                                     groupNewView.Settings.AppearancesSmall.HeaderAppearance.Image = NewCustomViewImage
                                     groupNewView.Settings.AppearancesLarge.HeaderAppearance.Image = NewCustomViewImage
-                                    Dim objClass As New Objects.ObjectNamed(groupNewView.Key, groupNewView.Text)
+                                    Dim objClass As New Gallanex.Common.Classes.Objects.ObjectNamed(groupNewView.Key, groupNewView.Text)
                                     groupNewView.Tag = objClass
                                     If Not Me.UltraExplorerBar Is Nothing Then
                                         If Me.UltraExplorerBar.Groups.Exists(groupNewView.Key) = False Then
@@ -339,7 +339,7 @@ Partial Public Class ImpactforACT
                     exBarGroup.Settings.AppearancesLarge.HeaderAppearance.Image = navBarBitmap
                     exBarGroup.Visible = MakeVisible
 
-                    Dim objClass As New Objects.ObjectNamed(ViewKey, DisplayName)
+                    Dim objClass As New Gallanex.Common.Classes.Objects.ObjectNamed(ViewKey, DisplayName)
                     exBarGroup.Tag = objClass
 
                     If MakeVisible Then exBarGroup.Visible = True

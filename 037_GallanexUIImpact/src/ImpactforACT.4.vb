@@ -474,9 +474,9 @@ Partial Public Class ImpactforACT
             Cursor.Current = Cursors.WaitCursor
 
             Dim OpportunitiesManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
-            OpportunitiesManager = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            OpportunitiesManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
             Dim RelationManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
-            RelationManager = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+            RelationManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
             If UsrViewCalendar Is Nothing Then
                 ' The calendar view is created here only when the per-database master switch is
                 ' "TRUE". For example, database "Sales" reads the key

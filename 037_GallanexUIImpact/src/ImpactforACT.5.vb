@@ -69,8 +69,8 @@ Implements IPlugin
 	Public Sub mnuCall_Click(ByVal CommandID As String)
 		Try
 			System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-			Dim odsActivity As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_EXTENDED_ACTIVITY)
-			Dim odsRelation As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_RELATION_ENTITY_NAME)
+			Dim odsActivity As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_EXTENDED_ACTIVITY)
+			Dim odsRelation As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_RELATION_ENTITY_NAME)
 			If Me.UsrViewCalendar Is Nothing Then
 				' The calendar view is built on demand only when this per-database switch is TRUE
 				' in any letter case. For a database named Sales the key is
@@ -81,7 +81,7 @@ Implements IPlugin
 			End If
 			If Not Me.UsrViewCalendar Is Nothing Then
 				Dim odsType As DataSet = Nothing
-				Dim EditStyle As EditStyle
+				Dim EditStyle As Activities.EditStyle
 				odsType = LoadActivityTypesFromXML(HostFramework, PreferencesCalendar.xmlFileNameCalendarTypesEditForm, True)
 				' The edit style for activity type index 0 is read from the calendar's edit-form
 				' type file. That type is the one this command schedules.
@@ -141,15 +141,15 @@ Implements IPlugin
 	Public Sub mnuToDO_Click(ByVal CommandID As String)
 		Try
 			System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-			Dim odsActivity As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_EXTENDED_ACTIVITY)
-			Dim odsRelation As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_RELATION_ENTITY_NAME)
+			Dim odsActivity As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_EXTENDED_ACTIVITY)
+			Dim odsRelation As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, GALLANEX_RELATION_ENTITY_NAME)
 			If Me.UsrViewCalendar Is Nothing Then
 				Dim MasterSwitch As String = Preferences.GetValue(Preferences.CurrentDatabaseName & ".MasterSwitch.Act.UI.ICalendarView").ToString.ToUpper
 				If (MasterSwitch = "TRUE") Then CreateCustomViewCalendarView(True)
 			End If
 			If Not Me.UsrViewCalendar Is Nothing Then
 				Dim odsType As DataSet = Nothing
-				Dim EditStyle As EditStyle
+				Dim EditStyle As Activities.EditStyle
 				odsType = LoadActivityTypesFromXML(HostFramework, PreferencesCalendar.xmlFileNameCalendarTypesEditForm, True)
 				' Same edit-style lookup as the call command, keyed on activity type index 2.
 				EditStyle = GetEditStyle(odsType, HostFramework.Activities.GetActivityType(2).Name)
@@ -241,7 +241,7 @@ Implements IPlugin
 			' call.
 			Me.RemovehandlersToolkit()
 			AddHandler frmEntityDefine.EntityDefineSaved, AddressOf PreferencesSaved
-			CustomSubEntity.OpenDefineEntityGallanex(Me.HostApplication, Me.HostFramework, Nothing, Nothing, Nothing, Preferences)
+			Gallanex.Common.Classes.CustomSubEntity.OpenDefineEntityGallanex(Me.HostApplication, Me.HostFramework, Nothing, Nothing, Nothing, Preferences)
 			RemoveHandler frmEntityDefine.EntityDefineSaved, AddressOf PreferencesSaved
 			Me.AddhandlersToolkit()
 		Catch ex As Exception
@@ -410,7 +410,7 @@ Implements IPlugin
 			If Me.HostFramework.CustomEntities.GetCustomSubEntities.Length = 0 Then
 				If Not WelcomeWizard Is Nothing Then WelcomeWizard.showDialogWizard()
 			Else
-				CustomSubEntity.OpenCustomEntityManager(Me.HostApplication, Me.HostFramework, True, Preferences)
+				Gallanex.Common.Classes.CustomSubEntity.OpenCustomEntityManager(Me.HostApplication, Me.HostFramework, True, Preferences)
 			End If
 		Catch ex As Exception
 			LogError.Write(ex, "OpenWelcomeWizard")

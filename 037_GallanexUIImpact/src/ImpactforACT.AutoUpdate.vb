@@ -181,7 +181,7 @@ Partial Public Class ImpactforACT
                                 ' becomes 2 and "3.5" becomes 4. The rounded value has no
                                 ' fraction, so its text always parses as Int32 unless it is
                                 ' out of range.
-                                Dim d As Decimal = Math.Round(Convert.ToDecimal(objResults.ToString()))
+                                Dim d As Decimal = System.Math.Round(Convert.ToDecimal(objResults.ToString()))
                                 objnewValue = Convert.ToInt32(d.ToString())
                             ElseIf objResults.GetType.ToString = "System.Integer" Then
                                 objnewValue = Convert.ToInt32(objResults)

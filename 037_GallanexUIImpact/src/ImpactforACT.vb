@@ -71,6 +71,8 @@ Partial Public Class ImpactforACT
     Private PreferencesHistoryList As Preferences_View
 
     Private loFormFloat As Boolean = False
+    ' Debug mode: each view's own MasterSwitch preference replaces the database switch (off).
+    Private oDebugMode As Boolean = False
     Private oFormContainerContactList As frmContainer
     Private oFormContainerGroupList As frmContainer
     Private oFormContainerCompanyList As frmContainer
@@ -452,6 +454,7 @@ Partial Public Class ImpactforACT
 
 
 #Region "Properties and functions"
+    Private _oDSMathFunctions As DataSet
     Private Property oDSMathFunctions() As DataSet
         Get
             ' The data set is loaded once and cached. Setting it to Nothing forces a reload on the

@@ -9,6 +9,23 @@ Public Class DateStrings
         Month = 2
         Day = 4
         Minute = 8
+        ' The names callers pass for the same parts and their sums.
+        Years = 1
+        Yeas = 1
+        Months = 2
+        Days = 4
+        YearsMonths = 3
+        YearMonths = 3
+        YearMonth = 3
+        Years_And_Months = 3
+        MonthsDays = 6
+        MonthDays = 6
+        MonthDay = 6
+        Months_And_Days = 6
+        YearsMonthsDays = 7
+        YearMonthDay = 7
+        YMD = 7
+        Years_Months_And_Days = 7
     End Enum
 
     ''' <summary>

@@ -1049,6 +1049,7 @@ Public Class GallanexEnumorators
         Unknown = 21
         UseGroupParent = 22
         UseRecordParent = 23
+        Custom = 24
     End Enum
 
     Public Enum GradientModes

@@ -1,6 +1,9 @@
 Imports System.IO
 Imports Xunit
 
+' WinForms under Mono is not safe across threads: the test classes run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ColorRulesTests
 
     ''' <summary>Logs on to a working copy of the sample data, as the host does.</summary>

@@ -4,6 +4,9 @@ Imports System.Net.Sockets
 Imports Gallanex.Common.Data
 Imports Xunit
 
+' WinForms under Mono is not safe across threads: the test classes run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ConstantContactPushTests
 
     Private Shared Function FreePort() As Integer

@@ -2,6 +2,9 @@ Imports System.Windows.Forms
 Imports Gallanex.Common.Toolkit
 Imports Xunit
 
+' WinForms under Mono is not safe across threads: the test classes run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class MacroTests
 
     Private Shared Function Find(Of T As Control)(form As Form, name As String) As T

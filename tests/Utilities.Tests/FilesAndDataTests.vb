@@ -2,6 +2,9 @@ Imports System.IO
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
+' WinForms under Mono is not safe across threads: the test classes run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class FilesAndDataTests
 
     Private Shared Function NewTempFolder() As String

@@ -3,6 +3,9 @@ Imports System.Windows.Forms
 Imports Gallanex.Common.Views
 Imports Xunit
 
+' WinForms under Mono is not safe across threads: the test classes run one after another.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The name dialog the view designer opens for a new column set (frmNewFileName): a name that no
 ''' layout file of the folder has yet closes it with OK, so the designer saves the layout.

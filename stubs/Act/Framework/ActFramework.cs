@@ -13,6 +13,8 @@ namespace Act.Framework
         public Companies.CompanyManager Companies { get; private set; }
         public Groups.GroupManager Groups { get; private set; }
         public Opportunities.OpportunityManager Opportunities { get; private set; }
+        /// <summary>The products opportunities are sold with (the Product table).</summary>
+        public Opportunities.ProductManager Products { get; private set; }
         public Activities.ActivityManager Activities { get; private set; }
         public Users.UserManager Users { get; private set; }
         public Roles.RoleManager Roles { get; private set; }
@@ -24,6 +26,10 @@ namespace Act.Framework
         public CustomEntities.CustomEntityDescriptorManager CustomEntities { get; private set; }
         /// <summary>The notes of the database.</summary>
         public Notes.NoteManager Notes { get; private set; }
+        public Histories.HistoryManager Histories { get; private set; }
+        public ActivityResources.ActivityResourceManager ActivityResources { get; private set; }
+        /// <summary>The logged-on user's preferences.</summary>
+        public PreferenceManager Preferences { get; private set; }
         /// <summary>The schema's fields (define, refresh).</summary>
         public Database.FieldDescriptorManager Fields { get; private set; }
         /// <summary>The database lock that schema changes take.</summary>
@@ -66,6 +72,7 @@ namespace Act.Framework
             Companies = new Companies.CompanyManager(this);
             Groups = new Groups.GroupManager(this);
             Opportunities = new Opportunities.OpportunityManager(this);
+            Products = new Opportunities.ProductManager(this);
             Activities = new Activities.ActivityManager(this);
             Users = new Users.UserManager(this);
             Roles = new Roles.RoleManager();
@@ -74,6 +81,9 @@ namespace Act.Framework
             Lookups = new Lookups.LookupManager(this);
             CustomEntities = new CustomEntities.CustomEntityDescriptorManager(this);
             Notes = new Notes.NoteManager(this);
+            Histories = new Histories.HistoryManager(this);
+            ActivityResources = new ActivityResources.ActivityResourceManager(this);
+            Preferences = new PreferenceManager(this);
             Fields = new Database.FieldDescriptorManager(this);
             Database = new Database.DatabaseManager();
             ActDatabase = new Database.ActDatabase(CurrentDatabase);

@@ -19,6 +19,8 @@ namespace Act.UI
         private readonly Panel viewPanel = new Panel { Name = "viewPanel", Dock = DockStyle.Fill };
         // ACT!'s navigation bar: an explorer bar that plug-ins find by its name, a group per view.
         private readonly Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar navBar = new Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar { Name = "ultraExplorerBar1", Dock = DockStyle.Left, Width = 120 };
+        // ACT!'s branding bar across the top of the window, found by its name.
+        private readonly TableLayoutPanel brandingBar = new TableLayoutPanel { Name = "brandingTablePanel", Dock = DockStyle.Top, Height = 40, ColumnCount = 1 };
         private readonly List<ToolStrip> toolBars = new List<ToolStrip>();
         private readonly StatusStrip status = new StatusStrip();
         internal CalendarViewMode CalendarMode = CalendarViewMode.Day;
@@ -43,6 +45,7 @@ namespace Act.UI
         public UIGroupManager UIGroupManager { get; private set; }
         public UIOpportunityManager UIOpportunityManager { get; private set; }
         public UILookupManager UILookupManager { get; private set; }
+        public LayoutDesigner.UILayoutDesignerManager UILayoutDesignerManager { get; private set; }
 
         /// <summary>The program's main window: the ActApplication made last.</summary>
         public static ActApplication Instance { get; private set; }
@@ -54,6 +57,12 @@ namespace Act.UI
             ClientSize = new System.Drawing.Size(900, 600);
             ActFramework = new Act.Framework.ActFramework();
             ApplicationState = new ActApplicationState();
+            ApplicationState.CurrentChanged += delegate (string entity)
+            {
+                EventHandler h = entity == "Contact" ? CurrentContactChanged : entity == "Company" ? CurrentCompanyChanged
+                    : entity == "Group" ? CurrentGroupChanged : CurrentOpportunityChanged;
+                if (h != null) h(this, EventArgs.Empty);
+            };
             Explorer = new ActExplorer();
             UIResourceManager = new UIResourceManager(this);
             UIDashboardManager = new UIDashboardManager(this);
@@ -64,6 +73,7 @@ namespace Act.UI
             UIGroupManager = new UIGroupManager(this);
             UIOpportunityManager = new UIOpportunityManager(this);
             UILookupManager = new UILookupManager(this);
+            UILayoutDesignerManager = new LayoutDesigner.UILayoutDesignerManager(this);
 
             CommandBar menus = new CommandBar("Connected Menus");
             Explorer.CommandBarCollection.Bars.Add(menus);
@@ -108,6 +118,8 @@ namespace Act.UI
             navBar.GroupClick += (s, e) => ExecuteCommand((string)e.Group.Tag);
             Controls.Add(viewPanel);
             Controls.Add(navBar);
+            brandingBar.Controls.Add(new Label { Name = "brandingLabel", Text = "ACT!", AutoSize = true });
+            Controls.Add(brandingBar);
             Controls.Add(status);
             Controls.Add(menu);
             MainMenuStrip = menu;
@@ -213,6 +225,24 @@ namespace Act.UI
 
         public void RevokeCommand(string urn) { commands.Remove(urn); }
 
+        /// <summary>Raised when the current contact, company, group or opportunity becomes another record.</summary>
+        public event EventHandler CurrentContactChanged;
+        public event EventHandler CurrentCompanyChanged;
+        public event EventHandler CurrentGroupChanged;
+        public event EventHandler CurrentOpportunityChanged;
+
+        /// <summary>Raised when the main window begins to close.</summary>
+        public event EventHandler UIClosing;
+
+        protected override void OnFormClosing(FormClosingEventArgs e)
+        {
+            if (UIClosing != null) UIClosing(this, EventArgs.Empty);
+            base.OnFormClosing(e);
+        }
+
+        /// <summary>Whether a command is registered for this URN.</summary>
+        public bool IsCommandRegistered(string urn) { return commands.ContainsKey(urn); }
+
         /// <summary>Logs on to a data file as a user: opens the records, raises AfterLogon and shows the contact detail view.</summary>
         public void Logon(string databaseFile, string userName, string password)
         {
@@ -225,7 +255,13 @@ namespace Act.UI
             ApplicationState.CurrentContact = ActFramework.Contacts.GetMyRecord();
             status.Items.Clear();
             status.Items.Add("Database: " + ActFramework.CurrentDatabase + "   User: " + ActFramework.CurrentUser.Name);
-            if (AfterLogon != null) AfterLogon(this, EventArgs.Empty);
+            // Each plug-in's handler runs on its own: one that fails is reported, as the host does for OnLoad.
+            if (AfterLogon != null)
+                foreach (EventHandler handler in AfterLogon.GetInvocationList())
+                {
+                    try { handler(this, EventArgs.Empty); }
+                    catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".AfterLogon: " + ex.Message); }
+                }
             UIContactManager.ShowDetailView();
         }
 

@@ -4,10 +4,30 @@ namespace Act.UI
 {
     public class ActApplicationState
     {
-        public Act.Framework.Contacts.Contact CurrentContact { get; internal set; }
-        public Act.Framework.Companies.Company CurrentCompany { get; internal set; }
-        public Act.Framework.Groups.Group CurrentGroup { get; internal set; }
-        public Act.Framework.Opportunities.Opportunity CurrentOpportunity { get; internal set; }
+        public Act.Framework.Contacts.Contact CurrentContact { get { return contact; } internal set { Set(ref contact, value, "Contact"); } }
+        public Act.Framework.Companies.Company CurrentCompany { get { return company; } internal set { Set(ref company, value, "Company"); } }
+        public Act.Framework.Groups.Group CurrentGroup { get { return group; } internal set { Set(ref group, value, "Group"); } }
+        public Act.Framework.Opportunities.Opportunity CurrentOpportunity { get { return opportunity; } set { Set(ref opportunity, value, "Opportunity"); } }
+        private Act.Framework.Contacts.Contact contact;
+        private Act.Framework.Companies.Company company;
+        private Act.Framework.Groups.Group group;
+        private Act.Framework.Opportunities.Opportunity opportunity;
+
+        /// <summary>Raised with the entity's name ("Contact", "Company", "Group", "Opportunity") when its
+        /// current record becomes another one; the main window raises its Current...Changed events.</summary>
+        internal event System.Action<string> CurrentChanged;
+
+        private void Set<T>(ref T field, T value, string entity) where T : class
+        {
+            if (object.ReferenceEquals(field, value)) return;
+            field = value;
+            if (CurrentChanged != null) CurrentChanged(entity);
+        }
+
+        /// <summary>The companies, groups and opportunities of their current lookups (none until one is made).</summary>
+        public Act.Framework.Companies.CompanyList CurrentCompanyList { get; internal set; }
+        public Act.Framework.Groups.GroupList CurrentGroupList { get; internal set; }
+        public Act.Framework.Opportunities.OpportunityList CurrentOpportunities { get; internal set; }
 
         /// <summary>The contacts of the current lookup.</summary>
         public Act.Framework.Contacts.ContactList CurrentContactList { get; internal set; }

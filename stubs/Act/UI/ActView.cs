@@ -44,7 +44,29 @@ namespace Act.UI
                     fields.Controls.Add(new Label { Text = name, AutoSize = true });
                     fields.Controls.Add(box);
                 }
-                Controls.Add(fields);
+                // As in ACT!: the layout above, the tabs below, a splitter between them (its name
+                // differs per view; companies and groups hold the layout in a split container).
+                Name = viewName.Replace("Act.UI.I", "");
+                TabControl tabs = new TabControl { Name = "Tabs", Dock = DockStyle.Fill };
+                tabs.TabPages.Add("Notes");
+                tabs.TabPages.Add("History");
+                tabs.TabPages.Add("Activities");
+                Splitter split = new Splitter { Name = viewName == "Act.UI.IContactDetailView" ? "Split" : viewName == "Act.UI.IOpportunityView" ? "splitter" : "splitter1", Dock = DockStyle.Top };
+                Controls.Add(tabs);
+                Controls.Add(split);
+                if (viewName == "Act.UI.ICompanyDetailView" || viewName == "Act.UI.IGroupDetailView")
+                {
+                    SplitContainer container = new SplitContainer { Name = "splitContainer1", Dock = DockStyle.Top, Height = 300 };
+                    fields.Dock = DockStyle.Fill;
+                    container.Panel2.Controls.Add(fields);
+                    Controls.Add(container);
+                }
+                else
+                {
+                    fields.Dock = DockStyle.Top;
+                    fields.Height = 300;
+                    Controls.Add(fields);
+                }
             }
             else
             {

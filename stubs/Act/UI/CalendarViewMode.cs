@@ -1,5 +1,10 @@
 // Stand-in for Act.UI.CalendarViewMode: the span the calendar shows.
 namespace Act.UI
 {
-    public enum CalendarViewMode { Day, Week, WorkWeek, Month }
+    public enum CalendarViewMode
+    {
+        Day, Week, WorkWeek, Month,
+        // The names other SDK versions give the same spans.
+        Daily = Day, Weekly = Week, Monthly = Month
+    }
 }

@@ -9,5 +9,8 @@ namespace Act.UI
 
         public void ShowDetailView() { app.ShowView("Act.UI.ICompanyDetailView"); }
         public void ShowListView() { app.ShowView("Act.UI.ICompanyListView"); }
+
+        /// <summary>Makes the company the current one and shows it in the company detail view.</summary>
+        public void ShowCompany(Act.Framework.Companies.Company company) { app.ApplicationState.CurrentCompany = company; ShowDetailView(); }
     }
 }

@@ -15,6 +15,30 @@ namespace Act.UI
 
         internal UILookupManager(ActApplication app) { this.app = app; }
 
+        /// <summary>Makes all companies the current company lookup (its first one the current company).</summary>
+        public void LookupAllCompanies()
+        {
+            var all = app.ActFramework.Companies.GetAll();
+            app.ApplicationState.CurrentCompanyList = new Act.Framework.Companies.CompanyList(all);
+            if (all.Count > 0) app.ApplicationState.CurrentCompany = all[0];
+        }
+
+        /// <summary>Makes all groups the current group lookup (its first one the current group).</summary>
+        public void LookupAllGroups()
+        {
+            var all = app.ActFramework.Groups.GetAll();
+            app.ApplicationState.CurrentGroupList = new Act.Framework.Groups.GroupList(all);
+            if (all.Count > 0) app.ApplicationState.CurrentGroup = all[0];
+        }
+
+        /// <summary>Makes all opportunities the current opportunity lookup (its first one the current opportunity).</summary>
+        public void LookupAllOpportunities()
+        {
+            var all = app.ActFramework.Opportunities.GetAll();
+            app.ApplicationState.CurrentOpportunities = new Act.Framework.Opportunities.OpportunityList(all);
+            if (all.Count > 0) app.ApplicationState.CurrentOpportunity = all[0];
+        }
+
         /// <summary>The advanced query dialog: the contacts whose field holds a text become the current lookup.</summary>
         public void ShowAdvancedQuery(Act.Framework.Lookups.Criteria[] criteria)
         {

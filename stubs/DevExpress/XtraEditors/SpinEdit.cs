@@ -13,6 +13,14 @@ namespace DevExpress.XtraEditors
                 EditValueChanged(this, e);
         }
 
+        private Repository.RepositoryItemSpinEdit properties;
+
+        /// <summary>The editor's settings; its limits are the box's Minimum and Maximum.</summary>
+        public Repository.RepositoryItemSpinEdit Properties
+        {
+            get { return properties ?? (properties = new Repository.RepositoryItemSpinEdit(this)); }
+        }
+
         public object EditValue
         {
             get { return Value; }

@@ -24,5 +24,18 @@ namespace Act.Framework.Activities
         {
             get { return recurSpec ?? (recurSpec = new ActivityRecurSpec()); }
         }
+
+        // The companies, groups and opportunities the activity is linked to: ID lists of the activity's row
+        // (CompanyIDs, GroupIDs, OpportunityIDs), as ContactIDs for its contacts.
+        public Act.Framework.Companies.CompanyList GetCompanies() { return Framework.Companies.GetCompaniesByID(null, LinkedIDs("CompanyIDs")); }
+        public Act.Framework.Groups.GroupList GetGroups() { return Framework.Groups.GetGroupsByID(null, LinkedIDs("GroupIDs")); }
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return Framework.Opportunities.GetOpportunitiesByID(null, LinkedIDs("OpportunityIDs")); }
+
+        private Guid[] LinkedIDs(string field)
+        {
+            System.Collections.Generic.List<Guid> ids = new System.Collections.Generic.List<Guid>();
+            foreach (string id in Record.Get(field, "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) ids.Add(new Guid(id));
+            return ids.ToArray();
+        }
     }
 }

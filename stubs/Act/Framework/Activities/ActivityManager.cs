@@ -57,10 +57,19 @@ namespace Act.Framework.Activities
             return new ActivityList(Between(start, end, filter));
         }
 
+        /// <summary>The fields of the Activity table.</summary>
+        public Act.Framework.ComponentModel.DBFieldDescriptor[] GetFieldDescriptors()
+        {
+            List<Act.Framework.ComponentModel.DBFieldDescriptor> all = new List<Act.Framework.ComponentModel.DBFieldDescriptor>();
+            foreach (string c in FieldSchema.Columns(framework.Store, "Activity")) all.Add(new ActivityFieldDescriptor(framework.Store, c));
+            return all.ToArray();
+        }
+
         public ActivityType[] GetActivityTypes(bool includeSystemTypes)
         {
             List<ActivityType> types = new List<ActivityType>();
-            foreach (Record r in framework.Store.Records("ActivityType")) types.Add(new ActivityType((string)r.Row["Name"]));
+            foreach (Record r in framework.Store.Records("ActivityType"))
+                types.Add(new ActivityType((string)r.Row["Name"]) { ActivityTypeId = types.Count, IsActive = r.Get<bool>("IsActive", true) });
             return types.ToArray();
         }
 
@@ -72,10 +81,41 @@ namespace Act.Framework.Activities
             return index >= 0 && index < types.Length ? types[index] : null;
         }
 
+        /// <summary>The activity type of this name (any case); null where there is none.</summary>
+        public ActivityType GetActivityType(string name)
+        {
+            foreach (ActivityType t in GetActivityTypes(true))
+                if (string.Equals(t.Name, name, StringComparison.OrdinalIgnoreCase)) return t;
+            return null;
+        }
+
+        /// <summary>The Regarding entries of an activity type: the regarding texts of the database's activities
+        /// of that type, sorted, each once.</summary>
+        public Act.Framework.PickLists.PickList GetRegardingPicklist(ActivityType type)
+        {
+            SortedSet<string> items = new SortedSet<string>(StringComparer.OrdinalIgnoreCase);
+            foreach (Record r in framework.Store.Records("Activity"))
+            {
+                string regarding = r.Get<string>("Regarding", "");
+                if (regarding.Length > 0 && (type == null || string.Equals(r.Get<string>("TypeName", ""), type.Name, StringComparison.OrdinalIgnoreCase)))
+                    items.Add(regarding);
+            }
+            return new Act.Framework.PickLists.PickList("Regarding", new List<string>(items).ToArray());
+        }
+
+        /// <summary>The users of the database, whose calendars activities can be scheduled on.</summary>
+        public List<Act.Framework.ActivityAvailUsers.AvailUser> GetAvailUsers()
+        {
+            List<Act.Framework.ActivityAvailUsers.AvailUser> users = new List<Act.Framework.ActivityAvailUsers.AvailUser>();
+            foreach (Record r in framework.Store.Records("User")) users.Add(new Act.Framework.ActivityAvailUsers.AvailUser(new Act.Framework.Users.User(r)));
+            return users;
+        }
+
         public ActivityPriority[] GetActivityPriorities(bool includeCustom)
         {
             List<ActivityPriority> list = new List<ActivityPriority>();
-            foreach (Record r in framework.Store.Records("Priority")) list.Add(new ActivityPriority((string)r.Row["Name"]));
+            foreach (Record r in framework.Store.Records("Priority"))
+                list.Add(new ActivityPriority((string)r.Row["Name"]) { Id = list.Count, SortId = r.Get<int>("SortId", list.Count), IsActive = r.Get<bool>("IsActive", true) });
             return list.ToArray();
         }
 

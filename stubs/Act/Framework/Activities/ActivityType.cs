@@ -7,6 +7,12 @@ namespace Act.Framework.Activities
 
         internal ActivityType(string name) { Name = name; }
 
+        /// <summary>The type's number: its position among the database's types (as GetActivityType(int) takes it).</summary>
+        public int ActivityTypeId { get; internal set; }
+
+        /// <summary>False for a type the database keeps but no longer offers (its IsActive column).</summary>
+        public bool IsActive { get; internal set; } = true;
+
         public override string ToString() { return Name; }
     }
 }

@@ -3,5 +3,9 @@ namespace Act.Framework.Activities
 {
     public interface IActivity
     {
+        /// <summary>The companies, groups and opportunities the activity is linked to.</summary>
+        Act.Framework.Companies.CompanyList GetCompanies();
+        Act.Framework.Groups.GroupList GetGroups();
+        Act.Framework.Opportunities.OpportunityList GetOpportunities();
     }
 }

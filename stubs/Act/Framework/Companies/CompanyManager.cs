@@ -3,7 +3,7 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Companies
 {
-    public class CompanyManager
+    public class CompanyManager : Act.Framework.MutableEntities.MutableEntityManager
     {
         private readonly ActFramework framework;
 
@@ -19,6 +19,7 @@ namespace Act.Framework.Companies
 
         /// <summary>The fields of the Company table.</summary>
         public CompanyFieldDescriptor[] GetFieldDescriptors() { return GetCompanyFieldDescriptors(); }
+        protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
 
         /// <summary>The fields of the Company table.</summary>
         public CompanyFieldDescriptor[] GetCompanyFieldDescriptors()

@@ -11,6 +11,31 @@ namespace Act.Framework.Contacts
             set { Record.Set("FullName", value); }
         }
 
+        /// <summary>The first name: a FirstName field where the database has one, else the full name less its last word.</summary>
+        public string FirstName
+        {
+            get
+            {
+                string first = Record.Get<string>("FirstName", null);
+                if (first != null) return first;
+                string full = FullName.Trim();
+                int last = full.LastIndexOf(' ');
+                return last < 0 ? "" : full.Substring(0, last).Trim();
+            }
+        }
+
+        /// <summary>The last name: a LastName field where the database has one, else the last word of the full name.</summary>
+        public string LastName
+        {
+            get
+            {
+                string lastName = Record.Get<string>("LastName", null);
+                if (lastName != null) return lastName;
+                string full = FullName.Trim();
+                return full.Substring(full.LastIndexOf(' ') + 1);
+            }
+        }
+
         /// <summary>The contact's company name.</summary>
         public string Company
         {
@@ -18,6 +43,40 @@ namespace Act.Framework.Contacts
             set { Record.Set("Company", value); }
         }
 
+        /// <summary>User when a user of the database has this contact record, else Contact.</summary>
+        public ContactType ContactType
+        {
+            get
+            {
+                foreach (Record u in Record.Store.Records("User"))
+                    if (u.Get<System.Guid>("ContactID", System.Guid.Empty) == ID && ID != System.Guid.Empty) return ContactType.User;
+                return ContactType.Contact;
+            }
+        }
+
         public override string ToString() { return FullName; }
+
+        /// <summary>The ID of the company whose name the contact's Company field holds (Guid.Empty when none has it).</summary>
+        public System.Guid CompanyID
+        {
+            get
+            {
+                string name = Company;
+                if (name.Length > 0)
+                    foreach (Record c in Record.Store.Records("Company"))
+                        if (string.Equals(c.Get<string>("Name", ""), name, System.StringComparison.OrdinalIgnoreCase)) return c.ID;
+                return System.Guid.Empty;
+            }
+        }
+
+        /// <summary>The opportunities of this contact (those whose ContactID is the contact's); no sorting or filtering.</summary>
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.IFilterCriteria[] filterCriteria)
+        {
+            System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity> found = new System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity>();
+            if (ID != System.Guid.Empty)
+                foreach (Record o in Record.Store.Records("Opportunity"))
+                    if (o.Get("ContactID", System.Guid.Empty) == ID) found.Add(new Act.Framework.Opportunities.Opportunity(o));
+            return new Act.Framework.Opportunities.OpportunityList(found);
+        }
     }
 }

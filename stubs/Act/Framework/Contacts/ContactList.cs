@@ -10,6 +10,9 @@ namespace Act.Framework.Contacts
 
         internal ContactList(IEnumerable<Contact> contacts) { Items = new List<Contact>(contacts); }
 
+        /// <summary>The fields the list shows as columns where it is bound (a picker's list adds address, phone ... fields).</summary>
+        public List<ContactFieldDescriptor> FieldDescriptors { get; } = new List<ContactFieldDescriptor>();
+
         public int Count { get { return Items.Count; } }
         public Contact this[int index] { get { return Items[index]; } }
 

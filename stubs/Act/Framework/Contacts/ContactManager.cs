@@ -4,7 +4,7 @@ using System.Data;
 
 namespace Act.Framework.Contacts
 {
-    public class ContactManager
+    public class ContactManager : Act.Framework.MutableEntities.MutableEntityManager
     {
         private readonly ActFramework framework;
 
@@ -49,6 +49,7 @@ namespace Act.Framework.Contacts
 
         /// <summary>The fields of the Contact table.</summary>
         public ContactFieldDescriptor[] GetFieldDescriptors() { return GetContactFieldDescriptors(); }
+        protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
 
         /// <summary>The fields of the Contact table.</summary>
         public ContactFieldDescriptor[] GetContactFieldDescriptors()
@@ -82,6 +83,15 @@ namespace Act.Framework.Contacts
                 if (c != null) found.Add(c);
             }
             return new ContactList(found);
+        }
+
+        /// <summary>All contacts, ordered by the sort criteria.</summary>
+        public ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            List<Contact> all = new List<Contact>(GetAll().Items);
+            // A stable sort: contacts the criteria don't tell apart keep the database's order.
+            all = new List<Contact>(System.Linq.Enumerable.OrderBy(all, c => c, Comparer<Contact>.Create((x, y) => Act.Shared.Collections.SortCriteria.Compare(sortCriteria, x, y))));
+            return new ContactList(all);
         }
 
         /// <summary>The contacts of the given IDs that exist, in the order of the IDs.</summary>

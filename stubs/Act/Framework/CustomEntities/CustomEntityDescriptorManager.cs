@@ -27,6 +27,7 @@ namespace Act.Framework.CustomEntities
             defs.Columns.Add("Name");
             defs.Columns.Add("DisplayName");
             defs.Columns.Add("ParentEntity", typeof(int));
+            defs.Columns.Add("Description");
             DataSet file = new DataSet("ActDatabase");
             file.Tables.Add(defs.Clone());
             if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
@@ -80,6 +81,7 @@ namespace Act.Framework.CustomEntities
             r.Set("Name", name);
             r.Set("DisplayName", string.IsNullOrEmpty(displayName) ? name : displayName);
             r.Set("ParentEntity", Convert.ToInt32(parentEntities));
+            r.Set("Description", description);
             AddRecordTable(name);
             r.Update();
             return new CustomEntityDescriptor(r);

@@ -4,7 +4,7 @@ using System.Collections.Generic;
 
 namespace Act.Framework.CustomEntities
 {
-    public class CustomEntityManager<T>
+    public class CustomEntityManager<T> : Act.Framework.MutableEntities.MutableEntityManager
     {
         /// <summary>The parents a custom table's records can attach to (flags, as the descriptor's ParentEntity).</summary>
         public enum CustomEntityParentAttachment { None = 0, Contact = 1, Group = 2, Company = 4, Opportunity = 8 }
@@ -24,6 +24,10 @@ namespace Act.Framework.CustomEntities
                 all.Add(new CustomEntityFieldDescriptor(Framework.Store, ManagedEntity.Name, c));
             return all.ToArray();
         }
+
+        /// <summary>The table's fields, as GetCustomEntityFieldDescriptors.</summary>
+        public CustomEntityFieldDescriptor[] GetFieldDescriptors() { return GetCustomEntityFieldDescriptors(); }
+        protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
 
         internal T Make(Record r)
         {
@@ -45,7 +49,7 @@ namespace Act.Framework.CustomEntities
             List<T> found = new List<T>();
             foreach (Record r in Framework.Store.Records(ManagedEntity.Name))
                 if (where(r) && FilterClause.PassesAll(filterCriteria, r)) found.Add(Make(r));
-            return new CustomEntityList<T>(found);
+            return new CustomEntityList<T>(found) { NewEntity = CreateEntity };
         }
     }
 }

@@ -1,7 +1,15 @@
-// Stands in for Act.Framework.CustomEntities.ParentEntity (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Framework.CustomEntities.ParentEntity (outside code that can't be had): the parents a custom
+// table's records attach to, as flags (the values the descriptor's ParentEntity column and
+// CustomEntityManager.CustomEntityParentAttachment hold: Contact 1, Group 2, Company 4, Opportunity 8).
 namespace Act.Framework.CustomEntities
 {
-    public class ParentEntity
+    [System.Flags]
+    public enum ParentEntity
     {
+        None = 0,
+        Contact = 1,
+        Group = 2,
+        Company = 4,
+        Opportunity = 8
     }
 }

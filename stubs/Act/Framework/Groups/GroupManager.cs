@@ -3,7 +3,7 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Groups
 {
-    public class GroupManager
+    public class GroupManager : Act.Framework.MutableEntities.MutableEntityManager
     {
         private readonly ActFramework framework;
 
@@ -19,6 +19,7 @@ namespace Act.Framework.Groups
 
         /// <summary>The fields of the Group table.</summary>
         public GroupFieldDescriptor[] GetFieldDescriptors() { return GetGroupFieldDescriptors(); }
+        protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
 
         /// <summary>The fields of the Group table.</summary>
         public GroupFieldDescriptor[] GetGroupFieldDescriptors()

@@ -9,6 +9,9 @@ namespace Act.Framework.Notes
 
         public System.Guid ID { get { return Record == null ? System.Guid.Empty : Record.ID; } }
         public string NoteText { get { return Record == null ? null : Record.Get<string>("Text", ""); } }
+        /// <summary>Writes the note to the database (a new one is added).</summary>
+        public void Update() { Record.Update(); }
+
         public System.DateTime DisplayDate { get { return Record == null ? System.DateTime.MinValue : Record.Get<System.DateTime>("DisplayDate", System.DateTime.MinValue); } }
     }
 }

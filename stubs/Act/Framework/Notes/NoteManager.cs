@@ -56,6 +56,28 @@ namespace Act.Framework.Notes
             return new Note(r);
         }
 
+        /// <summary>The note types of the database (the system's own).</summary>
+        public NoteType[] GetNoteTypes()
+        {
+            List<NoteType> types = new List<NoteType>();
+            foreach (SystemNoteType t in Enum.GetValues(typeof(SystemNoteType))) types.Add(new NoteType(t));
+            return types.ToArray();
+        }
+
+        /// <summary>A new note of the contact; its Update() writes it to the database.</summary>
+        public Note CreateNote(NoteType noteType, string noteText, DateTime displayDate, bool isPrivate, Act.Framework.Contacts.Contact contact)
+        {
+            Record r = new Record(framework.Store, Table, null);
+            r.Set("Text", noteText);
+            r.Set("DisplayDate", displayDate);
+            r.Set("NoteTypeID", noteType == null ? (int)SystemNoteType.Note : noteType.ID);
+            r.Set("IsPrivate", isPrivate);
+            r.Set("CreatedByID", framework.CurrentUser.ContactID);
+            r.Set("ManagerID", framework.CurrentUser.ContactID);
+            r.Set("ContactIDs", IDs(new[] { contact }));
+            return new Note(r);
+        }
+
         private static string IDs(IEnumerable records)
         {
             List<string> ids = new List<string>();

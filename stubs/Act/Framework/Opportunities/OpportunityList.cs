@@ -14,6 +14,9 @@ namespace Act.Framework.Opportunities
 
         public int Count { get { return Items.Count; } }
 
+        /// <summary>Whether the list holds the record (the same record: its ID).</summary>
+        public bool Contains(Opportunity record) { return record != null && Items.Exists(x => x.ID == record.ID); }
+
         public Opportunity this[int index] { get { return Items[index]; } }
 
         public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Opportunities
 {
-    public class OpportunityManager
+    public class OpportunityManager : Act.Framework.MutableEntities.MutableEntityManager
     {
         private readonly ActFramework framework;
 
@@ -26,6 +26,7 @@ namespace Act.Framework.Opportunities
         }
         /// <summary>The fields of the Opportunity table.</summary>
         public OpportunityFieldDescriptor[] GetFieldDescriptors() { return GetOpportunityFieldDescriptors(); }
+        protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
         /// <summary>The fields of the Opportunity table.</summary>
         public OpportunityFieldDescriptor[] GetOpportunityFieldDescriptors()
         {

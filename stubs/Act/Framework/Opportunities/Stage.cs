@@ -3,5 +3,12 @@ namespace Act.Framework.Opportunities
 {
     public class Stage
     {
+        public Stage() { }
+        internal Stage(string name) { Name = name; }
+
+        /// <summary>The stage's name (the Stage field of an opportunity).</summary>
+        public string Name { get; private set; }
+
+        public override string ToString() { return Name ?? ""; }
     }
 }

@@ -27,6 +27,14 @@ namespace Act.Framework.Users
                 if (string.Equals(u.Name, userName, System.StringComparison.OrdinalIgnoreCase)) return u;
             return null;
         }
+        /// <summary>The user of the ID (a user's own ID, as a record manager ID, or the ID of the user's contact
+        /// record, as GetMyRecord's), or null.</summary>
+        public User GetUser(System.Guid id)
+        {
+            foreach (User u in Users)
+                if (u.ID == id || u.ContactID == id) return u;
+            return null;
+        }
         /// <summary>The user whose contact record this is, or null.</summary>
         public User GetUser(Act.Framework.Contacts.Contact contact)
         {

@@ -6,5 +6,14 @@ namespace Act.UI.Core
         public CommandBarButton(string text, string toolTip, string category, string urn,
                                 System.Drawing.Image largeImage, System.Drawing.Image smallImage)
             : base(text, urn) { ToolTip = toolTip; LargeImage = largeImage; SmallImage = smallImage; }
+
+        /// <summary>An item with an icon, a display style and a separator before it.</summary>
+        public CommandBarButton(string text, string toolTip, string category, string urn,
+                                System.Drawing.Icon icon, ItemDisplayStyle displayStyle, bool hasSeparator)
+            : base(text, urn)
+        {
+            ToolTip = toolTip; Icon = icon; DisplayStyle = displayStyle; HasSeparator = hasSeparator;
+            if (icon != null) SmallImage = icon.ToBitmap();
+        }
     }
 }

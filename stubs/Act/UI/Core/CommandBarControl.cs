@@ -7,7 +7,7 @@ namespace Act.UI.Core
 {
     public class CommandBarControl
     {
-        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText, TextAndIcon }
+        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText, TextAndIcon, ImageOnly, ImageInMenu, ImageAndTextOnly }
 
         /// <summary>What an item's Click runs: the item and empty event data (a Visual Basic handler may
         /// take (sender, e) or no arguments).</summary>

@@ -25,6 +25,9 @@ namespace Act.UI.Core
             }
         }
 
+        /// <summary>Whether an item with this URN is on the bar, at any depth.</summary>
+        public bool Contains(string urn) { return this[urn] != null; }
+
         public void Add(CommandBarControl c) { Items.Add(c); CommandBarControl.Changed(); }
 
         /// <summary>Removes a top item, or an item of any depth from its parent.</summary>

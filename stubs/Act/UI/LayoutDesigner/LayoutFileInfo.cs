@@ -3,5 +3,14 @@ namespace Act.UI.LayoutDesigner
 {
     public class LayoutFileInfo
     {
+        public LayoutFileInfo() { }
+
+        internal LayoutFileInfo(string fileName, LayoutType layoutType) { this.fileName = fileName; this.layoutType = layoutType; }
+
+        /// <summary>The layout file (its full path).</summary>
+        public string fileName;
+
+        /// <summary>The kind of record the layout shows.</summary>
+        public LayoutType layoutType;
     }
 }

@@ -15,6 +15,9 @@ namespace DevExpress.XtraEditors.Controls
 
         public string Description { get; set; }
 
+        /// <summary>The name accessibility tools read for the choice.</summary>
+        public string AccessibleName { get; set; }
+
         public override string ToString() { return Description ?? string.Empty; }
     }
 }

@@ -14,6 +14,8 @@ namespace DevExpress.XtraEditors.Repository
         /// <summary>The columns the choices are laid out in; 0 puts them all on one row.</summary>
         public int Columns { get; set; }
 
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+
         public void BeginInit() { }
 
         public void EndInit() { }

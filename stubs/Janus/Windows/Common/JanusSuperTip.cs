@@ -5,6 +5,13 @@ namespace Janus.Windows.Common
     {
         public event System.EventHandler<Janus.Windows.Common.ToolTipPopUpEventArgs> ToolTipPopUp;
 
+        /// <summary>Milliseconds a tip stays shown.</summary>
+        public int AutoPopDelay { get; set; } = 5000;
+
+        public System.Drawing.Font Font { get; set; }
+
+        public System.Windows.Forms.ImageList ImageList { get; set; }
+
         private readonly System.Collections.Generic.Dictionary<object, SuperTipSettings> tips = new System.Collections.Generic.Dictionary<object, SuperTipSettings>();
 
         /// <summary>Gives the component its tip; null settings take it away.</summary>

@@ -16,5 +16,8 @@ namespace Janus.Windows.Common
         public System.Drawing.Image FooterImage { get; set; }
 
         public ToolTipStyle ToolTipStyle { get; set; }
+
+        /// <summary>The component whose ImageList the tip's image indexes point into.</summary>
+        public object ImageListProvider { get; set; }
     }
 }

@@ -3,5 +3,10 @@ namespace Janus.Windows.EditControls
 {
     public class UIButton : System.Windows.Forms.Button
     {
+
+        public ButtonStyle ButtonStyle { get; set; }
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+
+        public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
     }
 }

@@ -12,5 +12,17 @@ namespace Janus.Windows.EditControls
         [System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)]
         public UIColorPicker ColorPicker { get { return colorPicker; } }
 
+
+        /// <summary>The colour chosen; setting it tells SelectedColorChanged.</summary>
+        public System.Drawing.Color SelectedColor
+        {
+            get { return colorPicker.SelectedColor; }
+            set
+            {
+                if (colorPicker.SelectedColor == value) return;
+                colorPicker.SelectedColor = value;
+                if (SelectedColorChanged != null) SelectedColorChanged(this, System.EventArgs.Empty);
+            }
+        }
     }
 }

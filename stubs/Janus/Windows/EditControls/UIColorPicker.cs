@@ -10,5 +10,7 @@ namespace Janus.Windows.EditControls
         {
             if (MoreColorsButtonClick != null) MoreColorsButtonClick(this, e);
         }
+
+        public System.Drawing.Color SelectedColor { get; set; }
     }
 }

@@ -12,7 +12,12 @@ namespace Janus.Windows.EditControls
 
         public override string ToString()
         {
-            return System.Convert.ToString(Value);
+            return Text ?? System.Convert.ToString(Value);
         }
+
+        /// <summary>The text shown for the item; the value's text when none is set.</summary>
+        public string Text { get; set; }
+
+        public System.Drawing.Image Image { get; set; }
     }
 }

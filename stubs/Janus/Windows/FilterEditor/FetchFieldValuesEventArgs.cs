@@ -3,5 +3,17 @@ namespace Janus.Windows.FilterEditor
 {
     public class FetchFieldValuesEventArgs : System.EventArgs
     {
+
+        public FetchFieldValuesEventArgs() { }
+
+        public FetchFieldValuesEventArgs(FilterCondition filterCondition) { FilterCondition = filterCondition; }
+
+        /// <summary>The condition whose field wants its values.</summary>
+        public FilterCondition FilterCondition { get; set; }
+
+        /// <summary>Whether the handler gave a list of values.</summary>
+        public TriState HasValueList { get; set; }
+
+        public Janus.Windows.GridEX.GridEXValueListItemCollection ValueList { get; set; }
     }
 }

@@ -16,5 +16,29 @@ namespace Janus.Windows.FilterEditor
             get { return builtInTextsData; }
             set { builtInTextsData = value ?? ""; }
         }
+
+        // Settings kept as set.
+        public bool AllowFilterByFieldValue { get; set; }
+        public bool AllowNegateRootCondition { get; set; }
+        public bool AutoApply { get; set; }
+        public bool AutomaticHeightResize { get; set; }
+        public AvailableConditionOperators AvailableConditionOperators { get; set; }
+        public Janus.Data.ConditionOperator DefaultConditionOperator { get; set; }
+        public Janus.Windows.UI.Dock.PanelInnerAreaStyle InnerAreaStyle { get; set; }
+        public System.Drawing.Size MinSize { get { return base.MinimumSize; } set { base.MinimumSize = value; } }
+        public Janus.Windows.UI.Dock.ScrollMode ScrollMode { get; set; }
+        public int ScrollStep { get; set; }
+        public Janus.Windows.Common.VisualStyle VisualStyle { get; set; }
+
+        /// <summary>The grid whose rows the filter applies to.</summary>
+        public Control SourceControl { get; set; }
+
+        /// <summary>Reads the source's fields again.</summary>
+        public void Reload()
+        {
+            Invalidate();
+        }
+
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
     }
 }

@@ -5,6 +5,11 @@ namespace Janus.Windows.GridEX
     {
         Default,
         Flat,
-        Custom
+        Custom,
+        Empty,
+        Raised,
+        RaisedLight,
+        Sunken,
+        SunkenLight
     }
 }

@@ -3,5 +3,12 @@ namespace Janus.Windows.GridEX
 {
     public class ColumnActionEventArgs : System.EventArgs
     {
+
+        public ColumnActionEventArgs() { }
+
+        public ColumnActionEventArgs(GridEXColumn column) { Column = column; }
+
+        /// <summary>The column acted on.</summary>
+        public GridEXColumn Column { get; set; }
     }
 }

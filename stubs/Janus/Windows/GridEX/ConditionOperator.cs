@@ -6,6 +6,25 @@ namespace Janus.Windows.GridEX
         Equal,
         NotEqual,
         Contains,
-        BeginsWith
+        BeginsWith,
+        Between,
+        NotBetween,
+        GreaterThan,
+        GreaterThanOrEqualTo,
+        LessThan,
+        LessThanOrEqualTo,
+        NotContains,
+        EndsWith,
+        NotEndsWith,
+        NotBeginsWith,
+        IsEmpty,
+        NotIsEmpty,
+        IsNull,
+        NotIsNull,
+        In,
+        NotIn,
+        Like,
+        NotLike,
+        IsNotNull
     }
 }

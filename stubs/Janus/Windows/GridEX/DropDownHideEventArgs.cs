@@ -3,5 +3,18 @@ namespace Janus.Windows.GridEX
 {
     public class DropDownHideEventArgs : System.EventArgs
     {
+        public DropDownHideEventArgs() { }
+
+        public DropDownHideEventArgs(GridEXColumn column, bool valueSelected)
+        {
+            Column = column;
+            ValueSelected = valueSelected;
+        }
+
+        /// <summary>The column whose drop-down list closed.</summary>
+        public GridEXColumn Column { get; private set; }
+
+        /// <summary>Whether an item of the list was chosen (false when the list closed without a choice).</summary>
+        public bool ValueSelected { get; private set; }
     }
 }

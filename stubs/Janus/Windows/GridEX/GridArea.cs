@@ -10,6 +10,19 @@ namespace Janus.Windows.GridEX
         FilterBar,
         NewRecordRow,
         NonClientAreaOfHeaderRow,
-        InnerControl
+        InnerControl,
+        GroupByBox,
+        TableHeaders,
+        FilterRow,
+        Header,
+        Cell,
+        Filter,
+        NewRow,
+        None,
+        RecordSelector,
+        Records,
+        TableHeader,
+        TotalRow,
+        NonClientArea
     }
 }

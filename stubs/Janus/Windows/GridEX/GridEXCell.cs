@@ -6,5 +6,16 @@ namespace Janus.Windows.GridEX
     {
         public GridEXColumn Column { get; set; }
         public object Value { get; set; }
+
+        private string text;
+
+        /// <summary>The text the cell shows: the value's, unless a handler set its own.</summary>
+        public string Text
+        {
+            get { return text ?? System.Convert.ToString(Value); }
+            set { text = value; }
+        }
+
+        public System.Drawing.Image Image { get; set; }
     }
 }

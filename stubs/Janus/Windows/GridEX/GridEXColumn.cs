@@ -56,5 +56,75 @@ namespace Janus.Windows.GridEX
         {
             get { return Table == null ? null : Table.GridEX; }
         }
+
+        public ColumnType ColumnType { get; set; } = ColumnType.Text;
+        public FilterEditType FilterEditType { get; set; }
+
+        /// <summary>The .NET format string of the cells.</summary>
+        public string FormatString { get; set; } = "";
+
+        /// <summary>Whether the column shows the row selector check box.</summary>
+        public bool ActAsSelector { get; set; }
+
+        public EditType EditType { get; set; } = EditType.TextBox;
+        public ColumnCompareTarget CompareTarget { get; set; }
+        public GroupInterval DefaultGroupInterval { get; set; } = GroupInterval.Default;
+        public bool HasValueList { get; set; }
+        public bool LimitToList { get; set; }
+
+        private readonly GridEXValueListItemCollection valueList = new GridEXValueListItemCollection();
+
+        /// <summary>The values the column's drop-down offers (HasValueList).</summary>
+        public GridEXValueListItemCollection ValueList { get { return valueList; } }
+
+        public AggregateFunction AggregateFunction { get; set; } = AggregateFunction.None;
+        public System.Drawing.Size BoundImageSize { get; set; }
+        public ColumnBoundMode BoundMode { get; set; }
+        public CellButtonDisplayMode ButtonDisplayMode { get; set; }
+        public ButtonStyle ButtonStyle { get; set; }
+        public string CellToolTipText { get; set; }
+        public SortIndicator SortIndicator { get; set; }
+        public string TotalFormatString { get; set; }
+
+        private readonly GridEXFormatStyle cellStyle = new GridEXFormatStyle();
+        public GridEXFormatStyle CellStyle { get { return cellStyle; } }
+
+        /// <summary>The type code of the column's data type (Object when none is known).</summary>
+        public TypeCode DataTypeCode
+        {
+            get { return dataTypeCode ?? (Type == null ? TypeCode.Object : Type.GetTypeCode(Type)); }
+            set { dataTypeCode = value; }
+        }
+        private TypeCode? dataTypeCode;
+
+        public TextAlignment TextAlignment { get; set; } = TextAlignment.Near;
+        /// <summary>The values a check-box column stores for checked and unchecked.</summary>
+        public object CheckBoxTrueValue { get; set; } = true;
+        public object CheckBoxFalseValue { get; set; } = false;
+        public FilterRowButtonStyle FilterRowButtonStyle { get; set; }
+        public bool AutoComplete { get; set; }
+        public bool AllowSize { get; set; } = true;
+        public bool AllowRemove { get; set; } = true;
+        public bool AllowGroup { get; set; } = true;
+        public bool AllowDrag { get; set; } = true;
+        public bool WordWrap { get; set; }
+        /// <summary>The edit mask of the cells.</summary>
+        public string InputMask { get; set; }
+        public System.Windows.Forms.CharacterCasing CharacterCasing { get; set; } = System.Windows.Forms.CharacterCasing.Normal;
+
+        /// <summary>The sort order of the column's sort key in its table, Ascending when it has none.</summary>
+        public SortOrder SortOrder
+        {
+            get
+            {
+                if (Table != null)
+                    foreach (GridEXSortKey key in Table.SortKeys)
+                        if (key.Column == this) return key.SortOrder;
+                return SortOrder.Ascending;
+            }
+        }
+
+        /// <summary>The value a new row takes in the column.</summary>
+        public object DefaultValue { get; set; }
     }
 }

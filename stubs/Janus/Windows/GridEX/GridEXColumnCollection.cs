@@ -14,5 +14,26 @@ namespace Janus.Windows.GridEX
                     return column;
             return null;
         }
+
+        /// <summary>The column at that index (declared here beside the key indexer, so that Visual Basic's
+        /// Columns(x) chooses between the two by the argument).</summary>
+        public new GridEXColumn this[int index]
+        {
+            get { return base[index]; }
+            set { base[index] = value; }
+        }
+
+        /// <summary>The column with that key, or null.</summary>
+        public GridEXColumn this[string key]
+        {
+            get { return Find(c => string.Equals(c.Key, key, System.StringComparison.OrdinalIgnoreCase)); }
+        }
+
+        /// <summary>Removes the column with that key; false if there is none.</summary>
+        public bool Remove(string key)
+        {
+            GridEXColumn column = this[key];
+            return column != null && Remove(column);
+        }
     }
 }

@@ -50,5 +50,48 @@ namespace Janus.Windows.GridEX
         {
             return value.Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]");
         }
+
+        public GridEXFilterCondition() { }
+
+        public GridEXFilterCondition(GridEXColumn column, ConditionOperator conditionOperator, object value1)
+        {
+            Column = column;
+            ConditionOperator = conditionOperator;
+            Value1 = value1;
+        }
+
+        /// <summary>A condition with two values (Between).</summary>
+        public GridEXFilterCondition(GridEXColumn column, ConditionOperator conditionOperator, object value1, object value2)
+            : this(column, conditionOperator, value1)
+        {
+            Value2 = value2;
+        }
+
+        /// <summary>The second value (Between, NotBetween).</summary>
+        public object Value2 { get; set; }
+
+        /// <summary>Whether the condition is negated (NOT).</summary>
+        public bool Negation { get; set; }
+
+        private readonly System.Collections.Generic.List<GridEXFilterCondition> conditions = new System.Collections.Generic.List<GridEXFilterCondition>();
+
+        /// <summary>The conditions joined to this one (AddCondition).</summary>
+        public System.Collections.Generic.List<GridEXFilterCondition> Conditions { get { return conditions; } }
+
+        /// <summary>The operator that joins this condition to the one before it.</summary>
+        public LogicalOperator LogicalOperator { get; set; }
+
+        /// <summary>Joins another condition to this one.</summary>
+        public void AddCondition(LogicalOperator logicalOperator, GridEXFilterCondition condition)
+        {
+            condition.LogicalOperator = logicalOperator;
+            conditions.Add(condition);
+        }
+
+        /// <summary>Joins another condition to this one with And.</summary>
+        public void AddCondition(GridEXFilterCondition condition)
+        {
+            AddCondition(LogicalOperator.And, condition);
+        }
     }
 }

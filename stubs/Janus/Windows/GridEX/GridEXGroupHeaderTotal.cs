@@ -5,5 +5,18 @@ namespace Janus.Windows.GridEX
     public class GridEXGroupHeaderTotal
     {
         public GridEXTable Table { get; set; }
+
+        public string Key { get; set; }
+
+        /// <summary>The column under which the total shows.</summary>
+        public GridEXColumn ColumnAlign { get; set; }
+
+        public FormatMode TotalFormatMode { get; set; }
+        public string TotalFormatString { get; set; }
+        public string TotalPrefix { get; set; }
+        public string TotalSuffix { get; set; }
+
+        private readonly GridEXFormatStyle formatStyle = new GridEXFormatStyle();
+        public GridEXFormatStyle FormatStyle { get { return formatStyle; } }
     }
 }

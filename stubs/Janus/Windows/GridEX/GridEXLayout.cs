@@ -10,5 +10,11 @@ namespace Janus.Windows.GridEX
 
         /// <summary>The layout as the designer saved it, kept as set.</summary>
         public string LayoutString { get; set; }
+
+        /// <summary>The grid the layout was taken from, if any.</summary>
+        public GridEX GridEX { get; set; }
+
+        /// <summary>Takes the grid's present state into the layout (the stand-in's layout keeps what was set on it).</summary>
+        public void Update() { }
     }
 }

@@ -7,5 +7,77 @@ namespace Janus.Windows.GridEX
         public object DataRow { get; internal set; }
 
         public RowType RowType { get; internal set; }
+
+
+        /// <summary>The row's index in the grid (its Position), -1 for none.</summary>
+        public int RowIndex { get; internal set; } = -1;
+
+        public int Position { get { return RowIndex; } }
+
+        /// <summary>Whether the row's selector check box is ticked.</summary>
+        private bool isChecked;
+
+        public bool IsChecked
+        {
+            get { return Grid != null && RowIndex >= 0 ? Grid.IsRowChecked(RowIndex) : isChecked; }
+            set { isChecked = value; if (Grid != null && RowIndex >= 0) Grid.CheckRow(RowIndex, value); }
+        }
+
+        private GridEXFormatStyle rowStyle;
+
+        /// <summary>The row's own colours and font; null until a handler gives one.</summary>
+        public GridEXFormatStyle RowStyle
+        {
+            get { return rowStyle; }
+            set { rowStyle = value; }
+        }
+
+
+        internal GridEX Grid { get; set; }
+
+        /// <summary>The row's cells, one per column of the grid's root table, with the values of its data item.</summary>
+        public GridEXCell[] Cells
+        {
+            get
+            {
+                System.Collections.Generic.List<GridEXCell> cells = new System.Collections.Generic.List<GridEXCell>();
+                if (Grid == null || Grid.RootTable == null || DataRow == null)
+                    return cells.ToArray();
+                System.ComponentModel.PropertyDescriptorCollection props = System.ComponentModel.TypeDescriptor.GetProperties(DataRow);
+                foreach (GridEXColumn column in Grid.RootTable.Columns)
+                {
+                    GridEXCell cell = new GridEXCell();
+                    cell.Column = column;
+                    System.ComponentModel.PropertyDescriptor prop = props[column.DataMember ?? column.Key];
+                    cell.Value = prop == null ? null : prop.GetValue(DataRow);
+                    cells.Add(cell);
+                }
+                return cells.ToArray();
+            }
+        }
+
+        /// <summary>The row's position among all rows of the grid.</summary>
+        public int AbsolutePosition { get { return RowIndex; } }
+
+        // Group rows (the stand-in shows records only, so a record row has none of these).
+        public int Children { get { return 0; } }
+        public bool Expanded { get; set; }
+        public string GroupCaption { get; set; }
+        public object GroupValue { get; set; }
+        public GridEXRow[] GetChildRows() { return new GridEXRow[0]; }
+
+        /// <summary>Starts an edit of the row's data item.</summary>
+        public void BeginEdit()
+        {
+            System.ComponentModel.IEditableObject item = DataRow as System.ComponentModel.IEditableObject;
+            if (item != null) item.BeginEdit();
+        }
+
+        /// <summary>Writes the edit of the row's data item.</summary>
+        public void EndEdit()
+        {
+            System.ComponentModel.IEditableObject item = DataRow as System.ComponentModel.IEditableObject;
+            if (item != null) item.EndEdit();
+        }
     }
 }

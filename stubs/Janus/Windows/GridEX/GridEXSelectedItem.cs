@@ -19,5 +19,11 @@ namespace Janus.Windows.GridEX
         {
             return row;
         }
+
+        /// <summary>The index of the selected row in the grid.</summary>
+        public int Position
+        {
+            get { return row.RowIndex; }
+        }
     }
 }

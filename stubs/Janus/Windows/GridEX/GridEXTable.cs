@@ -137,5 +137,34 @@ namespace Janus.Windows.GridEX
                 }
             }
         }
+
+        private GridEXFormatConditionCollection formatConditions;
+
+        public GridEXFormatConditionCollection FormatConditions
+        {
+            get { return formatConditions ?? (formatConditions = new GridEXFormatConditionCollection(this)); }
+        }
+
+        public InheritableBoolean ColumnHeaders { get; set; }
+        public InheritableBoolean RepeatHeaders { get; set; }
+
+        /// <summary>The list of the data source (relation) the table shows.</summary>
+        public string DataMember { get; set; }
+
+        /// <summary>The filter in force on the table; null for none.</summary>
+        public GridEXFilterCondition FilterApplied
+        {
+            get { return FilterCondition; }
+        }
+
+        public string Caption { get; set; }
+
+        /// <summary>The text lines of the column headers.</summary>
+        public int HeaderLines { get; set; } = 1;
+
+        private readonly List<GridEXGroupHeaderTotal> groupHeaderTotals = new List<GridEXGroupHeaderTotal>();
+
+        /// <summary>The totals shown in the group headers of the table.</summary>
+        public List<GridEXGroupHeaderTotal> GroupHeaderTotals { get { return groupHeaderTotals; } }
     }
 }

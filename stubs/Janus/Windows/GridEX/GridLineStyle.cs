@@ -4,6 +4,7 @@ namespace Janus.Windows.GridEX
     public enum GridLineStyle
     {
         Solid,
-        Dotted
+        Dotted,
+        Dots
     }
 }

@@ -14,6 +14,8 @@ namespace Janus.Windows.GridEX
         MonthAndYear,
         Quarter,
         Text,
-        Year
+        Year,
+        Value,
+        None
     }
 }

@@ -6,6 +6,8 @@ namespace Janus.Windows.GridEX
         Default,
         Never,
         Always,
-        ExpandedGroup
+        ExpandedGroup,
+        /// <summary>Totals shown for expanded groups (the code's name for ExpandedGroup).</summary>
+        EnabledGroupExpanded = ExpandedGroup
     }
 }

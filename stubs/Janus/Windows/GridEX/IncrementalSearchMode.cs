@@ -5,6 +5,12 @@ namespace Janus.Windows.GridEX
     {
         None,
         Row,
-        EntireText
+        EntireText,
+        AlwaysWildcard,
+        FirstCharacter,
+        AllCharacters,
+        EveryCharacter,
+        StartsWithPattern,
+        Contains
     }
 }

@@ -3,5 +3,12 @@ namespace Janus.Windows.GridEX
 {
     public class RowLoadEventArgs : System.EventArgs
     {
+
+        public RowLoadEventArgs() { }
+
+        public RowLoadEventArgs(GridEXRow row) { Row = row; }
+
+        /// <summary>The row being loaded or formatted.</summary>
+        public GridEXRow Row { get; set; }
     }
 }

@@ -7,6 +7,8 @@ namespace Janus.Windows.GridEX
         GroupHeader,
         GroupFooter,
         NewRecord,
-        TotalRow
+        TotalRow,
+        FilterRow,
+        GroupTotalRow
     }
 }

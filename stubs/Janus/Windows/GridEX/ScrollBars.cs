@@ -7,6 +7,7 @@ namespace Janus.Windows.GridEX
         Horizontal,
         Vertical,
         Both,
-        Automatic
+        Automatic,
+        Auto = Automatic
     }
 }

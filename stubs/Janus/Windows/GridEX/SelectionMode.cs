@@ -4,6 +4,8 @@ namespace Janus.Windows.GridEX
     public enum SelectionMode
     {
         SingleSelection,
-        MultipleSelection
+        MultipleSelection,
+        None,
+        MultipleCellSelection
     }
 }

@@ -8,6 +8,14 @@ namespace Janus.Windows.GridEX
         Headers = 1,
         FilterBar = 2,
         GroupByBox = 4,
-        ControlBorder = 8
+        ControlBorder = 8,
+        ControlBorders = 16,
+        GridLinesColumns = 32,
+        HeaderGroupByBox = 64,
+        ScrollBarColumns = 128,
+        ScrollBars = 256,
+        /// <summary>The column headers (Headers).</summary>
+        ColumnHeaders = Headers,
+        All = Headers | FilterBar | GroupByBox | ControlBorder | ControlBorders | GridLinesColumns | HeaderGroupByBox | ScrollBarColumns | ScrollBars
     }
 }

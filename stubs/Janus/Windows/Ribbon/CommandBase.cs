@@ -26,6 +26,18 @@ namespace Janus.Windows.Ribbon
             }
         }
 
+        public string Key { get; set; }
+
+        public string Name { get; set; }
+
+        public int ImageIndex { get; set; } = -1;
+
+        public string ImageKey { get; set; }
+
+        public System.Drawing.Image Image { get; set; }
+
+        public bool Enabled { get; set; } = true;
+
         public bool Visible
         {
             get { return visible; }

@@ -3,5 +3,11 @@ namespace Janus.Windows.Ribbon
 {
     public class CommandEventArgs : System.EventArgs
     {
+        public CommandEventArgs() { }
+
+        public CommandEventArgs(CommandBase command) { Command = command; }
+
+        /// <summary>The command the event is about.</summary>
+        public CommandBase Command { get; private set; }
     }
 }

@@ -47,6 +47,33 @@ namespace Janus.Windows.Ribbon
             Height = TabStripHeight + GroupsHeight;
         }
 
+        private readonly ButtonCommand helpButton = new ButtonCommand();
+        private readonly Janus.Windows.Common.JanusSuperTip superTipComponent = new Janus.Windows.Common.JanusSuperTip();
+
+        /// <summary>The backstage menu as the designer writes it (XML).</summary>
+        public string BackstageMenuData { get; set; }
+
+        /// <summary>The help button at the right of the tab strip.</summary>
+        public ButtonCommand HelpButton
+        {
+            get { return helpButton; }
+        }
+
+        /// <summary>The images the commands' ImageIndex points into.</summary>
+        public ImageList ImageList { get; set; }
+
+        public OfficeColorScheme OfficeColorScheme { get; set; }
+
+        public Color OfficeCustomColor { get; set; }
+
+        public bool ShowCustomizeButton { get; set; } = true;
+
+        /// <summary>The component that shows the commands' super tips.</summary>
+        public Janus.Windows.Common.JanusSuperTip SuperTipComponent
+        {
+            get { return superTipComponent; }
+        }
+
         public RibbonItemCollection<RibbonTab> Tabs
         {
             get { return tabs; }

@@ -15,6 +15,14 @@ namespace Janus.Windows.Ribbon
             commands = new RibbonItemCollection<CommandBase>(this);
         }
 
+        private readonly Janus.Windows.Common.SuperTipSettings dialogButtonSuperTipSettings = new Janus.Windows.Common.SuperTipSettings();
+
+        /// <summary>The tip of the group's dialog button.</summary>
+        public Janus.Windows.Common.SuperTipSettings DialogButtonSuperTipSettings
+        {
+            get { return dialogButtonSuperTipSettings; }
+        }
+
         public RibbonItemCollection<CommandBase> Commands
         {
             get { return commands; }

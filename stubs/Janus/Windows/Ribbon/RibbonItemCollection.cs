@@ -16,6 +16,12 @@ namespace Janus.Windows.Ribbon
             this.owner = owner;
         }
 
+        public void AddRange(T[] items)
+        {
+            foreach (T item in items)
+                Add(item);
+        }
+
         protected override void InsertItem(int index, T item)
         {
             base.InsertItem(index, item);

@@ -21,6 +21,10 @@ namespace Janus.Windows.Ribbon
             groups = new RibbonItemCollection<RibbonGroup>(this);
         }
 
+        public string Key { get; set; }
+
+        public string Name { get; set; }
+
         public string Text
         {
             get { return text; }

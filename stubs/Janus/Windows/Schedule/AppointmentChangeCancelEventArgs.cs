@@ -3,5 +3,16 @@ namespace Janus.Windows.Schedule
 {
     public class AppointmentChangeCancelEventArgs : System.EventArgs
     {
+
+        public AppointmentChangeCancelEventArgs() { }
+
+        public AppointmentChangeCancelEventArgs(ScheduleAppointment appointment, string propertyChanged) { Appointment = appointment; PropertyChanged = propertyChanged; }
+
+        public ScheduleAppointment Appointment { get; set; }
+
+        /// <summary>The name of the property about to change (StartTime, EndTime ...).</summary>
+        public string PropertyChanged { get; set; }
+
+        public bool Cancel { get; set; }
     }
 }

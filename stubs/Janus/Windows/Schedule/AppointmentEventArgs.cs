@@ -3,5 +3,11 @@ namespace Janus.Windows.Schedule
 {
     public class AppointmentEventArgs : System.EventArgs
     {
+
+        public AppointmentEventArgs() { }
+
+        public AppointmentEventArgs(ScheduleAppointment appointment) { Appointment = appointment; }
+
+        public ScheduleAppointment Appointment { get; set; }
     }
 }

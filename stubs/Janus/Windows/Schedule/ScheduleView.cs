@@ -7,6 +7,7 @@ namespace Janus.Windows.Schedule
         Day,
         WorkWeek,
         Week,
-        Month
+        Month,
+        MonthView = Month
     }
 }

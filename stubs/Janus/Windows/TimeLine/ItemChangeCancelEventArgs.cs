@@ -3,5 +3,13 @@ namespace Janus.Windows.TimeLine
 {
     public class ItemChangeCancelEventArgs : System.EventArgs
     {
+
+        public ItemChangeCancelEventArgs() { }
+
+        public ItemChangeCancelEventArgs(TimeLineItem item, string propertyChanged) { Item = item; PropertyChanged = propertyChanged; }
+
+        public TimeLineItem Item { get; set; }
+        public string PropertyChanged { get; set; }
+        public bool Cancel { get; set; }
     }
 }

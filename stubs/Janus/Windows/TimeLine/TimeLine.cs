@@ -18,6 +18,26 @@ namespace Janus.Windows.TimeLine
 
         public object DataSource { get; set; }
 
+        /// <summary>The first date shown.</summary>
+        public System.DateTime FirstDate { get; set; } = System.DateTime.Today;
+
+        /// <summary>How far the shown period reaches from FirstDate.</summary>
+        public System.TimeSpan VisiblePeriod { get; set; } = System.TimeSpan.FromDays(7);
+
+        /// <summary>Shows the next period: FirstDate moves on by VisiblePeriod.</summary>
+        public void MoveNext()
+        {
+            FirstDate = FirstDate + VisiblePeriod;
+            if (LastDateChanged != null) LastDateChanged(this, System.EventArgs.Empty);
+        }
+
+        /// <summary>Shows the previous period.</summary>
+        public void MovePrevious()
+        {
+            FirstDate = FirstDate - VisiblePeriod;
+            if (LastDateChanged != null) LastDateChanged(this, System.EventArgs.Empty);
+        }
+
         public string DataMember { get; set; }
 
         public List<string> Fields

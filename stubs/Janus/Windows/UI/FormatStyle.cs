@@ -7,5 +7,11 @@ namespace Janus.Windows.UI
         public TriState FontItalic { get; set; }
         public TriState FontUnderline { get; set; }
         public TriState FontStrikeout { get; set; }
+
+        public System.Drawing.Font Font { get; set; }
+        public System.Drawing.Color BackColor { get; set; }
+        public System.Drawing.Color ForeColor { get; set; }
+
+        public System.Drawing.Color BackColorGradient { get; set; }
     }
 }

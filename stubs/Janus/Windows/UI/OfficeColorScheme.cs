@@ -6,6 +6,9 @@ namespace Janus.Windows.UI
         Blue,
         Silver,
         Black,
-        Custom
+        Custom,
+        Gray,
+        Office2007,
+        White
     }
 }

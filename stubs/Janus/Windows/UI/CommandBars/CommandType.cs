@@ -8,6 +8,10 @@ namespace Janus.Windows.UI.CommandBars
         ToggleButton,
         ComboBoxCommand,
         FontPickerCommand,
-        ColorPickerCommand
+        ColorPickerCommand,
+        TextBoxCommand,
+        DateTimePickerCommand,
+        ComboBox,
+        ControlContainer
     }
 }

@@ -35,6 +35,17 @@ namespace Janus.Windows.UI.CommandBars
         public string ToolTipText { get; set; }
         public bool IsChecked { get; set; }
         public bool IsEnabled { get; set; } = true;
+        /// <summary>Enabled as the designer writes it; False disables the command (IsEnabled), True and Default enable it.</summary>
+        public Janus.Windows.UI.InheritableBoolean Enabled
+        {
+            get { return IsEnabled ? Janus.Windows.UI.InheritableBoolean.True : Janus.Windows.UI.InheritableBoolean.False; }
+            set { IsEnabled = value != Janus.Windows.UI.InheritableBoolean.False; }
+        }
+        public System.Drawing.Size Size { get; set; }
+        public ContentAlignment TextAlignment { get; set; } = ContentAlignment.MiddleCenter;
+        public TextImageRelation TextImageRelation { get; set; }
+        /// <summary>Raised when the value of the command's control (combo box, text box) changes.</summary>
+        public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> ControlValueChanged;
         public System.Windows.Forms.Shortcut Shortcut { get; set; }
         public FrequencyMode FrequencyMode { get; set; }
         public CommandStyle CommandStyle { get; set; }
@@ -105,6 +116,7 @@ namespace Janus.Windows.UI.CommandBars
         {
             if (value == null) return;
             ControlValue = value;
+            if (ControlValueChanged != null) ControlValueChanged(this, new CommandEventArgs(this));
             if (Manager != null) Manager.RaiseCommandControlValueChanged(this);
         }
 
@@ -112,6 +124,37 @@ namespace Janus.Windows.UI.CommandBars
         internal void PerformClick()
         {
             if (Click != null) Click(this, new CommandEventArgs(this));
+        }
+
+        public Janus.Windows.UI.InheritableBoolean Visible { get; set; } = Janus.Windows.UI.InheritableBoolean.True;
+        public string ImageKey { get; set; }
+        public object Tag { get; set; }
+        public string TagString { get; set; }
+        public DropDownButtonStyle DropDownButtonStyle { get; set; }
+
+        /// <summary>Closes the command's drop-down (the stand-in shows none open).</summary>
+        public void Collapse() { }
+
+        private System.Windows.Forms.Control control;
+
+        /// <summary>The control the command shows: its combo box for a combo command, else the one given it.</summary>
+        public System.Windows.Forms.Control Control
+        {
+            get { return control ?? (CommandType == CommandType.ComboBoxCommand || CommandType == CommandType.ComboBox ? GetUIComboBox() : null); }
+            set { control = value; }
+        }
+
+        public System.Drawing.Icon Icon { get; set; }
+
+        /// <summary>Opens the command's drop-down (the stand-in draws none).</summary>
+        public void Expand() { }
+
+        private Janus.Windows.EditControls.UIColorPicker colorPicker;
+
+        /// <summary>The colour picker of a colour-picker command.</summary>
+        public Janus.Windows.EditControls.UIColorPicker GetUIColorPicker()
+        {
+            return colorPicker ?? (colorPicker = new Janus.Windows.EditControls.UIColorPicker());
         }
     }
 }

@@ -103,5 +103,11 @@ namespace Janus.Windows.UI.CommandBars
             };
             return button;
         }
+
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+        public System.Drawing.Color OfficeCustomColor { get; set; }
+        public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
+
+        public CommandBarType CommandBarType { get; set; }
     }
 }

@@ -99,5 +99,18 @@ namespace Janus.Windows.UI.CommandBars
             UICommandLayoutFile.Load(commands, stream);
         }
 
+
+        public CommandStyle CommandsStyle { get; set; }
+        public Janus.Windows.UI.InheritableBoolean ShowCustomizeButton { get; set; }
+
+        public System.Drawing.Color OfficeCustomColor { get; set; }
+
+        private readonly UICommandStateStyles commandsStateStyles = new UICommandStateStyles();
+        public UICommandStateStyles CommandsStateStyles { get { return commandsStateStyles; } }
+
+        public object Tag { get; set; }
+
+        /// <summary>Forgets the bar settings saved for the manager (the stand-in keeps none).</summary>
+        public void ResetComponentSettings() { }
     }
 }

@@ -51,5 +51,7 @@ namespace Janus.Windows.UI.CommandBars
                 Items.Add(item);
             }
         }
+
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
     }
 }

@@ -8,6 +8,9 @@ namespace Janus.Windows.UI.Dock
         TiledHorizontal,
         TiledVertical,
         TaskPane,
-        Outlook
+        Outlook,
+        HorizontalTiles,
+        VerticalTiles,
+        TabGroup
     }
 }

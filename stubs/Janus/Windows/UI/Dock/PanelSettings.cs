@@ -11,5 +11,8 @@ namespace Janus.Windows.UI.Dock
         public bool AutoHideButtonVisible { get; set; } = true;
 
         public TabDisplayMode AutoHideTabDisplay { get; set; } = TabDisplayMode.ImageAndText;
+
+        public Janus.Windows.UI.InheritableBoolean BorderCaption { get; set; }
+        public System.Drawing.Color BorderPanelColor { get; set; }
     }
 }

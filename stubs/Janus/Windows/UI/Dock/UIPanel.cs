@@ -4,7 +4,7 @@ namespace Janus.Windows.UI.Dock
 
     public class UIPanel : UIPanelBase
     {
-        private readonly UIPanelInnerContainer innerContainer = new UIPanelInnerContainer();
+        private UIPanelInnerContainer innerContainer = new UIPanelInnerContainer();
 
         public UIPanel()
         {
@@ -12,9 +12,42 @@ namespace Janus.Windows.UI.Dock
             Controls.Add(innerContainer);
         }
 
+        /// <summary>The client panel; the designer may give one of its own, which takes the old one's place.</summary>
         public UIPanelInnerContainer InnerContainer
         {
             get { return innerContainer; }
+            set
+            {
+                if (value == null || value == innerContainer)
+                    return;
+                Controls.Remove(innerContainer);
+                innerContainer = value;
+                innerContainer.Dock = System.Windows.Forms.DockStyle.Fill;
+                Controls.Add(innerContainer);
+            }
         }
+
+        // Settings kept as set.
+        public Janus.Windows.UI.InheritableBoolean AllowPanelDrag { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AllowPanelDrop { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AllowResize { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AutoHideButtonVisible { get; set; }
+        public Janus.Windows.UI.InheritableBoolean BorderCaption { get; set; }
+        public Janus.Windows.UI.InheritableBoolean BorderPanel { get; set; }
+        public System.Drawing.Color BorderPanelColor { get; set; }
+        public PanelCaptionStyle CaptionStyle { get; set; }
+        public Janus.Windows.UI.InheritableBoolean CloseButtonVisible { get; set; }
+        public System.Drawing.Point FloatingLocation { get; set; }
+        public System.Drawing.Size FloatingSize { get; set; }
+        public string ImageKey { get; set; }
+
+        private readonly Janus.Windows.UI.FormatStyle captionFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle CaptionFormatStyle { get { return captionFormatStyle; } }
+
+        private readonly Janus.Windows.UI.FormatStyle innerContainerFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle InnerContainerFormatStyle { get { return innerContainerFormatStyle; } }
+
+        private readonly PanelTabStateStyles tabStateStyles = new PanelTabStateStyles();
+        public PanelTabStateStyles TabStateStyles { get { return tabStateStyles; } }
     }
 }

@@ -67,5 +67,23 @@ namespace Janus.Windows.UI.Dock
                     PanelManager.RaiseAutoHideChanged(this);
             }
         }
+
+        private bool closed;
+
+        /// <summary>A closed panel is hidden; opening it shows it again.</summary>
+        public bool Closed
+        {
+            get { return closed; }
+            set { closed = value; Visible = !value; }
+        }
+
+        public Janus.Windows.UI.InheritableBoolean CaptionVisible { get; set; }
+
+        /// <summary>Docked, floating or auto-hidden; auto-hide follows AutoHide.</summary>
+        public PanelDockState DockState
+        {
+            get { return AutoHide ? PanelDockState.AutoHide : PanelDockState.Docked; }
+            set { AutoHide = value == PanelDockState.AutoHide || value == PanelDockState.AutoHidden; }
+        }
     }
 }

@@ -19,5 +19,17 @@ namespace Janus.Windows.UI.Dock
         {
             get { return panels; }
         }
+
+        private readonly Janus.Windows.UI.FormatStyle captionFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle CaptionFormatStyle { get { return captionFormatStyle; } }
+
+        private UIPanelBase selectedPanel;
+
+        /// <summary>The panel of the group shown (its first when none was chosen).</summary>
+        public UIPanelBase SelectedPanel
+        {
+            get { return selectedPanel ?? (panels.Count > 0 ? panels[0] : null); }
+            set { selectedPanel = value; }
+        }
     }
 }

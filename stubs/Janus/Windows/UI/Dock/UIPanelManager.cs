@@ -79,5 +79,63 @@ namespace Janus.Windows.UI.Dock
             if (PanelAutoHideChanged != null)
                 PanelAutoHideChanged(this, new PanelActionEventArgs(panel));
         }
+
+        public System.Windows.Forms.ImageList ImageList { get; set; }
+        public string SettingsKey { get; set; }
+        public PanelVisualStyle VisualStyle { get; set; }
+
+        private readonly PanelPadding panelPadding = new PanelPadding();
+        public PanelPadding PanelPadding { get { return panelPadding; } }
+
+        private readonly System.Collections.Generic.Dictionary<System.Guid, object[]> panelInfo = new System.Collections.Generic.Dictionary<System.Guid, object[]>();
+
+        // The designer's record of where each panel (by Id) docks or floats; kept for the panels as given.
+        public void BeginPanelInfo() { panelInfo.Clear(); }
+        public void EndPanelInfo() { }
+        public void AddDockPanelInfo(System.Guid id, PanelGroupStyle groupStyle, PanelDockStyle dockStyle, bool autoHide, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { groupStyle, dockStyle, autoHide, size, visible }; }
+        public void AddDockPanelInfo(System.Guid id, System.Guid groupId, int size, bool visible) { panelInfo[id] = new object[] { groupId, size, visible }; }
+        public void AddDockPanelInfo(System.Guid id, PanelDockStyle dockStyle, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { dockStyle, size, visible }; }
+        public void AddFloatingPanelInfo(System.Guid id, System.Drawing.Point location, System.Drawing.Size size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { location, size, visible }; }
+
+        /// <summary>The panel (at any depth) with that name, or null.</summary>
+        public UIPanelBase FindPanel(string name)
+        {
+            return FindPanel(panels, name);
+        }
+
+        private static UIPanelBase FindPanel(System.Collections.Generic.IEnumerable<UIPanelBase> list, string name)
+        {
+            foreach (UIPanelBase panel in list)
+            {
+                if (panel.Name == name)
+                    return panel;
+                UIPanelGroup group = panel as UIPanelGroup;
+                if (group != null)
+                {
+                    UIPanelBase found = FindPanel(group.Panels, name);
+                    if (found != null)
+                        return found;
+                }
+            }
+            return null;
+        }
+
+        public bool AllowPanelDrag { get; set; } = true;
+        public bool AllowPanelDrop { get; set; } = true;
+        public Janus.Windows.UI.Office2007ColorScheme Office2007ColorScheme { get; set; }
+        public System.Drawing.Color Office2007CustomColor { get; set; }
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+        public System.Drawing.Color OfficeCustomColor { get; set; }
+        public int SplitterSize { get; set; }
+        public bool UseCompatibleTextRendering { get; set; }
+
+        private readonly Janus.Windows.UI.FormatStyle tabStripFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle TabStripFormatStyle { get { return tabStripFormatStyle; } }
+
+        private readonly TabbedMdiSettings tabbedMdiSettings = new TabbedMdiSettings();
+        public TabbedMdiSettings TabbedMdiSettings { get { return tabbedMdiSettings; } }
+
+        /// <summary>Forgets the layout settings saved under SettingsKey (the stand-in keeps none).</summary>
+        public void ResetComponentSettings() { }
     }
 }

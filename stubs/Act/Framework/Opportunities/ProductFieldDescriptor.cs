@@ -1,0 +1,10 @@
+// Stands in for Act.Framework.Opportunities.ProductFieldDescriptor: a field of the Product table.
+namespace Act.Framework.Opportunities
+{
+    public class ProductFieldDescriptor : Act.Framework.ComponentModel.DBFieldDescriptor
+    {
+        public ProductFieldDescriptor() { }
+
+        internal ProductFieldDescriptor(DataStore store, string column) : base(store, "Product", column) { }
+    }
+}

@@ -1,0 +1,29 @@
+// Stands in for DevExpress.XtraEditors.Controls.ImageListBoxItem: an entry of an ImageListBoxControl,
+// its value and the index of its image in the list's ImageList.
+namespace DevExpress.XtraEditors.Controls
+{
+    public class ImageListBoxItem
+    {
+        public ImageListBoxItem() : this(null, -1) { }
+
+        public ImageListBoxItem(object value) : this(value, -1) { }
+
+        public ImageListBoxItem(object value, int imageIndex)
+        {
+            Value = value;
+            ImageIndex = imageIndex;
+        }
+
+        public object Value { get; set; }
+
+        public int ImageIndex { get; set; }
+
+        public string Description { get; set; }
+
+        /// <summary>The text shown: the description, else the value.</summary>
+        public override string ToString()
+        {
+            return Description ?? (Value == null ? string.Empty : Value.ToString());
+        }
+    }
+}

@@ -1,0 +1,9 @@
+// Stands in for Janus.Windows.EditControls.ComboStyle: whether a UIComboBox's text can be typed in.
+namespace Janus.Windows.EditControls
+{
+    public enum ComboStyle
+    {
+        Combo,
+        DropDownList
+    }
+}

@@ -1,0 +1,12 @@
+// Stands in for Janus.Windows.GridEX.BackgroundGradientMode: the direction of a format style's background gradient.
+namespace Janus.Windows.GridEX
+{
+    public enum BackgroundGradientMode
+    {
+        None,
+        Horizontal,
+        Vertical,
+        DiagonalForward,
+        DiagonalBackward
+    }
+}

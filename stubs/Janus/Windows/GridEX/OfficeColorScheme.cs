@@ -1,0 +1,13 @@
+// Stands in for Janus.Windows.GridEX.OfficeColorScheme: the Office colour scheme of the grid.
+namespace Janus.Windows.GridEX
+{
+    public enum OfficeColorScheme
+    {
+        Blue,
+        Silver,
+        Black,
+        Custom,
+        System,
+        Gray
+    }
+}
