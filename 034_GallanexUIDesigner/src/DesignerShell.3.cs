@@ -7,8 +7,8 @@ using System.ComponentModel;
 using System.IO;
 using Gallanex.Common.Utilities.Objects;
 using Host;
-using Gallanex.Common.Classes.ACTData.Specialized;
-using Gallanex.Common.Classes.ACTData;
+// using Gallanex.Common.Classes.ACTData.Specialized;  (ACTData is a class of Gallanex.Common.Classes; no folder holds an ACTData.Specialized)
+using static Gallanex.Common.Classes.ACTData;
 
 namespace Gallanex.UI.Designer
 {

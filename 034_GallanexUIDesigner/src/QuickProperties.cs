@@ -16,7 +16,7 @@ using Gallanex.Common.Classes;
 using Gallanex.Common.Utilities;
 using Host;
 using Gallanex.Common.Classes.CustomControls;
-using Gallanex.Common.Classes.ACTData;
+using static Gallanex.Common.Classes.ACTData;
 
 namespace Gallanex.UI.Designer
 {

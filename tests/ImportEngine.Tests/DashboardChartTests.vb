@@ -2,9 +2,6 @@ Imports Xunit
 Imports DevExpress.XtraCharts
 Imports Gallanex.Common.Dashboards
 
-' WinForms under Mono is not safe across threads: the test classes run one after another.
-<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class DashboardChartTests
 
     ''' <summary>A new activity chart gets one bar series counting the activities per week of their start date.</summary>

@@ -7,7 +7,8 @@ namespace Act.Framework
     public class ActFramework
     {
         internal DataStore Store;
-        internal Users.User CurrentUser;
+        /// <summary>The logged-on user (null before LogOn).</summary>
+        public Users.User CurrentUser { get; internal set; }
 
         public Contacts.ContactManager Contacts { get; private set; }
         public Companies.CompanyManager Companies { get; private set; }

@@ -35,6 +35,12 @@ namespace Act.Framework.CustomEntities
             return new Act.Framework.Opportunities.OpportunityList(Linked("OpportunityIDs", "Opportunity", r => new Act.Framework.Opportunities.Opportunity(r)));
         }
 
+        // The attached records in the order they were attached (no sort criteria).
+        public Act.Framework.Contacts.ContactList GetContacts() { return GetContacts(null); }
+        public Act.Framework.Companies.CompanyList GetCompanies() { return GetCompanies(null); }
+        public Act.Framework.Groups.GroupList GetGroups() { return GetGroups(null); }
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return GetOpportunities(null); }
+
         /// <summary>The user who manages the record.</summary>
         public void SetRecordManager(Act.Framework.Users.User user) { Record.Set("RecordManagerIDs", user == null ? null : user.ID.ToString()); }
 

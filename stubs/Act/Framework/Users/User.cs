@@ -13,6 +13,9 @@ namespace Act.Framework.Users
 
         public string Name { get { return Record.Get<string>("Name", ""); } }
 
+        /// <summary>The name the user is shown by: the record's DisplayName, else the user name.</summary>
+        public string DisplayName { get { var d = Record.Get<string>("DisplayName", ""); return string.IsNullOrEmpty(d) ? Name : d; } }
+
         public Act.Framework.Roles.Role Role { get { return new Act.Framework.Roles.Role(Record.Get<string>("Role", "Standard")); } }
 
         internal Guid ContactID { get { return Record.Get<Guid>("ContactID", Guid.Empty); } }

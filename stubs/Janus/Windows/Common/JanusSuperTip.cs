@@ -12,6 +12,64 @@ namespace Janus.Windows.Common
 
         public System.Windows.Forms.ImageList ImageList { get; set; }
 
+        public JanusSuperTip() { }
+
+        public JanusSuperTip(System.ComponentModel.IContainer container)
+        {
+            if (container != null) container.Add(this);
+        }
+
+        public System.Drawing.Font FooterFont { get; set; }
+
+        public OfficeColorScheme OfficeColorScheme { get; set; }
+
+        /// <summary>The tip's back colour when OfficeColorScheme is Custom.</summary>
+        public System.Drawing.Color OfficeCustomColor { get; set; } = System.Drawing.SystemColors.Info;
+
+        private System.Windows.Forms.Form shown;
+        private System.Windows.Forms.Timer hideTimer;
+
+        /// <summary>Shows the tip (header, text, footer) at a screen point for duration milliseconds.</summary>
+        public void Show(SuperTipSettings settings, System.Drawing.Point location, int duration)
+        {
+            Hide();
+            if (settings == null) return;
+            var text = string.Join(System.Environment.NewLine + System.Environment.NewLine,
+                System.Linq.Enumerable.Where(new[] { settings.HeaderText, settings.Text, settings.FooterText },
+                    t => !string.IsNullOrEmpty(t)));
+            var form = new System.Windows.Forms.Form
+            {
+                FormBorderStyle = System.Windows.Forms.FormBorderStyle.None,
+                ShowInTaskbar = false,
+                StartPosition = System.Windows.Forms.FormStartPosition.Manual,
+                Location = location,
+                BackColor = OfficeColorScheme == OfficeColorScheme.Custom ? OfficeCustomColor : System.Drawing.SystemColors.Info,
+                AutoSize = true,
+                AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+            };
+            var label = new System.Windows.Forms.Label
+            {
+                Text = text,
+                AutoSize = true,
+                MaximumSize = settings.WordWrap ? new System.Drawing.Size(300, 0) : System.Drawing.Size.Empty,
+                Padding = new System.Windows.Forms.Padding(4)
+            };
+            if (Font != null) label.Font = Font;
+            form.Controls.Add(label);
+            shown = form;
+            form.Show();
+            hideTimer = new System.Windows.Forms.Timer { Interval = duration > 0 ? duration : AutoPopDelay };
+            hideTimer.Tick += (s, e) => Hide();
+            hideTimer.Start();
+        }
+
+        /// <summary>Takes a shown tip away.</summary>
+        public void Hide()
+        {
+            if (hideTimer != null) { hideTimer.Stop(); hideTimer.Dispose(); hideTimer = null; }
+            if (shown != null) { shown.Close(); shown.Dispose(); shown = null; }
+        }
+
         private readonly System.Collections.Generic.Dictionary<object, SuperTipSettings> tips = new System.Collections.Generic.Dictionary<object, SuperTipSettings>();
 
         /// <summary>Gives the component its tip; null settings take it away.</summary>

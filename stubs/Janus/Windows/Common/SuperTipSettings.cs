@@ -19,5 +19,8 @@ namespace Janus.Windows.Common
 
         /// <summary>The component whose ImageList the tip's image indexes point into.</summary>
         public object ImageListProvider { get; set; }
+
+        /// <summary>Whether the tip's text wraps (JanusSuperTip.Show draws it in a wrapping label).</summary>
+        public bool WordWrap { get; set; }
     }
 }
