@@ -15,6 +15,7 @@ using Gallanex.UI.Designer.Host;
 using Gallanex.UI.Designer.Loader;
 using Act.Framework;
 using Act.Framework.CustomEntities;
+using CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity;
 using Janus.Windows.GridEX;
 
 namespace Gallanex.UI.Designer

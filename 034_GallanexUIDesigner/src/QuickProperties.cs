@@ -13,6 +13,7 @@ using Act.Framework.Groups;
 using Act.Framework.Companies;
 using Act.Framework.Contacts;
 using Gallanex.Common.Classes;
+using CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity;
 using Gallanex.Common.Utilities;
 using Host;
 using Gallanex.Common.Classes.CustomControls;

@@ -23,6 +23,7 @@ namespace Act.Framework
         public SupplementalFiles.SupplementalFileManager SupplementalFileManager { get; private set; }
         /// <summary>Lookups of records by criteria.</summary>
         public Lookups.LookupManager Lookups { get; private set; }
+        public PickLists.PickListManager PickLists { get; private set; }
         /// <summary>The custom tables of the database.</summary>
         public CustomEntities.CustomEntityDescriptorManager CustomEntities { get; private set; }
         /// <summary>The notes of the database.</summary>
@@ -80,6 +81,7 @@ namespace Act.Framework
             CalendarDelegates = new CalendarDelegates.CalendarDelegateManager(this);
             SupplementalFileManager = new SupplementalFiles.SupplementalFileManager(databaseFile);
             Lookups = new Lookups.LookupManager(this);
+            PickLists = new PickLists.PickListManager(this);
             CustomEntities = new CustomEntities.CustomEntityDescriptorManager(this);
             Notes = new Notes.NoteManager(this);
             Histories = new Histories.HistoryManager(this);

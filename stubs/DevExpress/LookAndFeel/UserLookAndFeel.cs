@@ -5,5 +5,8 @@ namespace DevExpress.LookAndFeel
     {
         public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
         public bool UseDefaultLookAndFeel { get; set; } = true;
+
+        /// <summary>True: drawn in the Windows theme.</summary>
+        public bool UseWindowsXPTheme { get; set; }
     }
 }

@@ -10,6 +10,9 @@ namespace DevExpress.Utils
 
         public AppearanceOptions Options { get; } = new AppearanceOptions();
 
+        /// <summary>How the text is laid out (alignment).</summary>
+        public TextOptions TextOptions { get; } = new TextOptions();
+
         public System.Drawing.Color BackColor
         {
             get { return backColor; }

@@ -5,5 +5,10 @@ namespace DevExpress.XtraEditors
     {
         public event System.EventHandler EditValueChanged;
 
+        private readonly DevExpress.XtraEditors.Repository.RepositoryItemColorPickEdit properties = new DevExpress.XtraEditors.Repository.RepositoryItemColorPickEdit();
+
+        /// <summary>The editor's settings (automatic colour, buttons, ...).</summary>
+        public DevExpress.XtraEditors.Repository.RepositoryItemColorPickEdit Properties { get { return properties; } }
+
     }
 }

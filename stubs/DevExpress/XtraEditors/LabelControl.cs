@@ -3,5 +3,9 @@ namespace DevExpress.XtraEditors
 {
     public class LabelControl : System.Windows.Forms.Label
     {
+        private readonly DevExpress.Utils.AppearanceObject appearance = new DevExpress.Utils.AppearanceObject();
+
+        /// <summary>The colours, font and text layout the label is drawn with, as set.</summary>
+        public DevExpress.Utils.AppearanceObject Appearance { get { return appearance; } }
     }
 }

@@ -3,5 +3,9 @@ namespace DevExpress.XtraEditors
 {
     public class SimpleButton : System.Windows.Forms.Button
     {
+        private readonly DevExpress.Utils.AppearanceObject appearance = new DevExpress.Utils.AppearanceObject();
+
+        /// <summary>The colours and font the button is drawn with, as set.</summary>
+        public DevExpress.Utils.AppearanceObject Appearance { get { return appearance; } }
     }
 }

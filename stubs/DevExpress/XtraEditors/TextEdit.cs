@@ -10,5 +10,12 @@ namespace DevExpress.XtraEditors
         {
             get { return properties ?? (properties = new DevExpress.XtraEditors.Repository.RepositoryItemTextEdit(this)); }
         }
+
+        /// <summary>The shown text (null sets it empty).</summary>
+        public object EditValue
+        {
+            get { return Text; }
+            set { Text = value == null || value is System.DBNull ? string.Empty : System.Convert.ToString(value); }
+        }
     }
 }

@@ -18,6 +18,18 @@ namespace Act.Framework.Activities
         /// <summary>How many occurrences the activity has (1 for one that does not recur).</summary>
         public int RecurCount { get { return Record.Get("RecurCount", 1); } }
 
+        /// <summary>The activity's key in the data file.</summary>
+        public Guid ActivityId { get { return Record.ID; } }
+
+        /// <summary>When this occurrence starts (the activity's start time).</summary>
+        public DateTime OccurTime { get { return StartTime; } }
+
+        /// <summary>When this occurrence ends (its start plus the activity's length).</summary>
+        public DateTime OccurEndTime { get { return OccurTime.AddTicks(DurationValue); } }
+
+        /// <summary>The activity's length in ticks (end time less start time, never below zero).</summary>
+        public long DurationValue { get { long t = (EndTime - StartTime).Ticks; return t < 0 ? 0 : t; } }
+
         public RecurringChangeOption RecurChangeOption { get; set; }
 
         public ActivityRecurSpec RecurSpec

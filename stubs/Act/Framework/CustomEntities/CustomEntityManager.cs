@@ -27,6 +27,9 @@ namespace Act.Framework.CustomEntities
 
         /// <summary>The table's fields, as GetCustomEntityFieldDescriptors.</summary>
         public CustomEntityFieldDescriptor[] GetFieldDescriptors() { return GetCustomEntityFieldDescriptors(); }
+
+        /// <summary>The table's fields, as GetCustomEntityFieldDescriptors.</summary>
+        public Act.Framework.MutableEntities.MutableEntityFieldDescriptor[] GetMutableEntityFieldDescriptors() { return GetCustomEntityFieldDescriptors(); }
         protected override Act.Framework.ComponentModel.DBFieldDescriptor[] FieldDescriptors() { return GetFieldDescriptors(); }
 
         internal T Make(Record r)

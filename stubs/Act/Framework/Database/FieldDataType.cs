@@ -656,6 +656,7 @@ namespace Act.Framework.Database
         ByteArr,
         _Integer64,
         DecimalField,
-        CharacterCode
+        CharacterCode,
+        Bool
     }
 }

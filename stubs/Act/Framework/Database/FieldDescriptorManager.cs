@@ -38,6 +38,30 @@ namespace Act.Framework.Database
             FieldSchema.Define(framework.Store, TableOf(field.RecordType), field.Name, field.DisplayName ?? field.Name, field.ACTFieldType);
         }
 
+        /// <summary>The fields of a record type: its table's columns, with the display name, data type, length
+        /// and pick list their Field rows give.</summary>
+        public FieldDescriptorCollection GetFields(RecordType recordType)
+        {
+            string table = TableOf(recordType);
+            var all = new System.Collections.Generic.List<FieldDescriptor>();
+            if (framework != null && framework.Store != null)
+                foreach (string column in FieldSchema.Columns(framework.Store, table))
+                {
+                    System.Data.DataRow d = FieldSchema.Definition(framework.Store, table, column);
+                    string display = d == null ? null : d["DisplayName"] as string;
+                    var field = new FieldDescriptor(column, string.IsNullOrEmpty(display) ? column : display, recordType, FieldSchema.DataType(framework.Store, table, column));
+                    if (d != null && d.Table.Columns.Contains("Length") && !(d["Length"] is DBNull))
+                        field.Attributes[FieldProperty.Length] = new LengthAttribute(Convert.ToInt32(d["Length"]));
+                    if (d != null && d.Table.Columns.Contains("PickList") && !string.IsNullOrEmpty(d["PickList"] as string))
+                    {
+                        Act.Framework.PickLists.PickList list = framework.PickLists.GetPickList((string)d["PickList"]);
+                        if (list != null) field.Attributes[FieldProperty.PickList] = new PickListAttribute(list, false, false, false, false);
+                    }
+                    all.Add(field);
+                }
+            return new FieldDescriptorCollection(all);
+        }
+
         /// <summary>Tells the listeners the schema changed, unless notification is suspended.</summary>
         public void RefreshSchema()
         {

@@ -19,5 +19,18 @@ namespace Act.Framework.Opportunities
                 all.Add(new ProductFieldDescriptor(framework.Store, c));
             return all.ToArray();
         }
+
+        /// <summary>The manager of the products on opportunities: the OpportunityProduct table of the data file
+        /// (no fields where the database has no such table).</summary>
+        public Act.Framework.CustomEntities.CustomSubEntityManager<OpportunityProduct> OpportunityProductManager
+        {
+            get
+            {
+                Record definition = new Record(framework.Store, Act.Framework.CustomEntities.CustomEntityDescriptorManager.DefinitionTable, null);
+                definition.Set("Name", "OpportunityProduct");
+                definition.Set("DisplayName", "Opportunity Product");
+                return new Act.Framework.CustomEntities.CustomSubEntityManager<OpportunityProduct>(framework, new Act.Framework.CustomEntities.CustomEntityDescriptor(definition));
+            }
+        }
     }
 }

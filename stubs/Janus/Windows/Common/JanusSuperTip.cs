@@ -7,6 +7,7 @@ namespace Janus.Windows.Common
 
         /// <summary>Milliseconds a tip stays shown.</summary>
         public int AutoPopDelay { get; set; } = 5000;
+        public bool ShowAlways { get; set; }
 
         public System.Drawing.Font Font { get; set; }
 

@@ -12,5 +12,23 @@ namespace Janus.Windows.EditControls
         }
 
         public System.Drawing.Color SelectedColor { get; set; }
+
+        /// <summary>Raised when the user picks the automatic colour.</summary>
+        public event System.EventHandler AutomaticButtonClick;
+
+        protected virtual void OnAutomaticButtonClick(System.EventArgs e)
+        {
+            SelectedColor = AutomaticColor;
+            if (AutomaticButtonClick != null) AutomaticButtonClick(this, e);
+        }
+
+        // Settings kept as set.
+        public string AutomaticButtonText { get; set; }
+        public System.Drawing.Color AutomaticColor { get; set; }
+        public new Janus.Windows.UI.BorderStyle BorderStyle { get; set; }
+        public System.Drawing.Size ColorItemSize { get; set; }
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+        public System.Drawing.Color OfficeCustomColor { get; set; }
+        public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
     }
 }

@@ -5,6 +5,7 @@ namespace Janus.Windows.GridEX
     {
         Regular,
         Flat,
-        Popup
+        Popup,
+        Default
     }
 }

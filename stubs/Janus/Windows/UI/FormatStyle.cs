@@ -13,5 +13,6 @@ namespace Janus.Windows.UI
         public System.Drawing.Color ForeColor { get; set; }
 
         public System.Drawing.Color BackColorGradient { get; set; }
+        public float FontSize { get; set; }
     }
 }

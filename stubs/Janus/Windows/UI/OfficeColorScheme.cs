@@ -9,6 +9,7 @@ namespace Janus.Windows.UI
         Custom,
         Gray,
         Office2007,
-        White
+        White,
+        System
     }
 }

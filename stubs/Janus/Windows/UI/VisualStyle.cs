@@ -13,6 +13,7 @@ namespace Janus.Windows.UI
         OfficeXP,
         OneNote2007,
         VS2005,
-        VisualStudio2005
+        VisualStudio2005,
+        VS2010
     }
 }

@@ -5,6 +5,9 @@ namespace Janus.Windows.GridEX.EditControls
     {
         public NumericEditFormatMask FormatMask { get; set; }
 
+        /// <summary>Digits after the decimal point that Value writes (-1: as given).</summary>
+        public int DecimalDigits { get; set; } = -1;
+
         /// <summary>Aligns the text as the grid's TextAlignment names it (Near = left).</summary>
         public TextAlignment TextAlignment
         {
@@ -16,7 +19,7 @@ namespace Janus.Windows.GridEX.EditControls
         public object Value
         {
             get { decimal d; return decimal.TryParse(Text, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, out d) ? d : 0m; }
-            set { Text = value == null ? "" : System.Convert.ToString(value, System.Globalization.CultureInfo.CurrentCulture); }
+            set { Text = value == null ? "" : DecimalDigits >= 0 && value is System.IConvertible && !(value is string) ? System.Math.Round(System.Convert.ToDecimal(value, System.Globalization.CultureInfo.CurrentCulture), DecimalDigits).ToString("F" + DecimalDigits, System.Globalization.CultureInfo.CurrentCulture) : System.Convert.ToString(value, System.Globalization.CultureInfo.CurrentCulture); }
         }
     }
 }

@@ -7,7 +7,7 @@ namespace Janus.Windows.UI.CommandBars
 {
     public class UICommandBar : System.Windows.Forms.ToolStrip, System.ComponentModel.ISupportInitialize
     {
-        public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandClick;
+        public event Janus.Windows.UI.CommandBars.CommandEventHandler CommandClick;
 
         private readonly UICommandCollection commands = new UICommandCollection();
         private UICommandManager commandManager;
@@ -109,5 +109,9 @@ namespace Janus.Windows.UI.CommandBars
         public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
 
         public CommandBarType CommandBarType { get; set; }
+
+        private readonly Janus.Windows.UI.FormatStyle formatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle FormatStyle { get { return formatStyle; } }
+        public new Janus.Windows.UI.InheritableBoolean AllowMerge { get { return base.AllowMerge ? Janus.Windows.UI.InheritableBoolean.True : Janus.Windows.UI.InheritableBoolean.False; } set { base.AllowMerge = value != Janus.Windows.UI.InheritableBoolean.False; } }
     }
 }

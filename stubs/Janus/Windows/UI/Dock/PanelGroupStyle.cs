@@ -11,6 +11,7 @@ namespace Janus.Windows.UI.Dock
         Outlook,
         HorizontalTiles,
         VerticalTiles,
-        TabGroup
+        TabGroup,
+        Tabbed
     }
 }

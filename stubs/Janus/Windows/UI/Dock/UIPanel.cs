@@ -49,5 +49,14 @@ namespace Janus.Windows.UI.Dock
 
         private readonly PanelTabStateStyles tabStateStyles = new PanelTabStateStyles();
         public PanelTabStateStyles TabStateStyles { get { return tabStateStyles; } }
+
+        private readonly Janus.Windows.UI.FormatStyle activeCaptionFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle ActiveCaptionFormatStyle { get { return activeCaptionFormatStyle; } }
+
+        private readonly Janus.Windows.UI.FormatStyle infoTextFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle InfoTextFormatStyle { get { return infoTextFormatStyle; } }
+
+        public int CaptionHeight { get; set; }
+        public int ImageIndex { get; set; } = -1;
     }
 }

@@ -12,6 +12,11 @@ namespace Janus.Windows.UI.Dock
             panels = new UIPanelCollection(null, this);
         }
 
+        public UIPanelManager(System.ComponentModel.IContainer container) : this()
+        {
+            if (container != null) container.Add(this);
+        }
+
         public event PanelActionCancelEventHandler PanelStartDrag;
         public event PanelDragDropEventHandler PanelDrop;
         public event PanelActionCancelEventHandler PanelAutoHideChanging;
@@ -96,6 +101,8 @@ namespace Janus.Windows.UI.Dock
         public void AddDockPanelInfo(System.Guid id, System.Guid groupId, int size, bool visible) { panelInfo[id] = new object[] { groupId, size, visible }; }
         public void AddDockPanelInfo(System.Guid id, PanelDockStyle dockStyle, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { dockStyle, size, visible }; }
         public void AddFloatingPanelInfo(System.Guid id, System.Drawing.Point location, System.Drawing.Size size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { location, size, visible }; }
+        public void AddFloatingPanelInfo(System.Guid id, PanelGroupStyle groupStyle, bool autoHide, System.Drawing.Point location, System.Drawing.Size size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { groupStyle, autoHide, location, size, visible }; }
+        public void AddFloatingPanelInfo(System.Guid id, System.Guid groupId, int size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { groupId, size, visible }; }
 
         /// <summary>The panel (at any depth) with that name, or null.</summary>
         public UIPanelBase FindPanel(string name)
@@ -127,6 +134,9 @@ namespace Janus.Windows.UI.Dock
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
         public System.Drawing.Color OfficeCustomColor { get; set; }
         public int SplitterSize { get; set; }
+        public System.Drawing.Color BackColorAutoHideStrip { get; set; }
+        public System.Drawing.Color BackColorGradientAutoHideStrip { get; set; }
+        public System.Drawing.Color BackColorGradientSplitter { get; set; }
         public bool UseCompatibleTextRendering { get; set; }
 
         private readonly Janus.Windows.UI.FormatStyle tabStripFormatStyle = new Janus.Windows.UI.FormatStyle();

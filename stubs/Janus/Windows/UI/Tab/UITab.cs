@@ -5,5 +5,7 @@ namespace Janus.Windows.UI.Tab
     {
         public event System.EventHandler<Janus.Windows.UI.Tab.TabEventArgs> SelectedTabChanged;
 
+        public int FirstTabOffset { get; set; }
+
     }
 }
