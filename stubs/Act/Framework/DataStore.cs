@@ -76,6 +76,20 @@ namespace Act.Framework
             return null;
         }
 
+        /// <summary>Fills tables added after the data file was read (those made on first use) with their rows of the file.</summary>
+        internal void ReadRows(params DataTable[] tables)
+        {
+            if (tables.Length == 0 || !System.IO.File.Exists(Path)) return;
+            DataSet file = new DataSet("ActDatabase");
+            foreach (DataTable t in tables) file.Tables.Add(t.Clone());
+            file.ReadXml(Path, XmlReadMode.IgnoreSchema);
+            foreach (DataTable t in tables)
+            {
+                foreach (DataRow r in file.Tables[t.TableName].Rows) t.ImportRow(r);
+                t.AcceptChanges();
+            }
+        }
+
         internal void Save()
         {
             Data.AcceptChanges();

@@ -28,16 +28,10 @@ namespace Act.Framework.CustomEntities
             defs.Columns.Add("DisplayName");
             defs.Columns.Add("ParentEntity", typeof(int));
             defs.Columns.Add("Description");
-            DataSet file = new DataSet("ActDatabase");
-            file.Tables.Add(defs.Clone());
-            if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
-            foreach (DataRow d in file.Tables[DefinitionTable].Rows) defs.ImportRow(d);
-            foreach (DataRow d in defs.Rows) AddRecordTable(d["Name"] as string);
-            file = new DataSet("ActDatabase");
-            foreach (DataRow d in defs.Rows) file.Tables.Add(store.Table((string)d["Name"]).Clone());
-            if (file.Tables.Count > 0 && System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
-            foreach (DataTable t in file.Tables)
-                foreach (DataRow r in t.Rows) store.Table(t.TableName).ImportRow(r);
+            store.ReadRows(defs);
+            List<DataTable> records = new List<DataTable>();
+            foreach (DataRow d in defs.Rows) { AddRecordTable(d["Name"] as string); records.Add(store.Table((string)d["Name"])); }
+            store.ReadRows(records.ToArray());
             store.Data.AcceptChanges();
         }
 

@@ -30,11 +30,7 @@ namespace Act.Framework.Histories
             t.Columns.Add("CompanyIDs");
             t.Columns.Add("IsPrivate", typeof(bool));
             t.Columns.Add("Attachment");
-            DataSet file = new DataSet("ActDatabase");
-            file.Tables.Add(t.Clone());
-            if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
-            foreach (DataRow r in file.Tables[Table].Rows) t.ImportRow(r);
-            t.AcceptChanges();
+            store.ReadRows(t);
         }
 
         internal const string TypeTable = "HistoryType";
@@ -48,11 +44,7 @@ namespace Act.Framework.Histories
             t.Columns.Add("ID", typeof(int));
             t.Columns.Add("Name");
             t.Columns.Add("ActivityTypeName");
-            DataSet file = new DataSet("ActDatabase");
-            file.Tables.Add(t.Clone());
-            if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
-            foreach (DataRow r in file.Tables[TypeTable].Rows) t.ImportRow(r);
-            t.AcceptChanges();
+            store.ReadRows(t);
         }
 
         /// <summary>The history types that record results of the activity type (all of them for none).</summary>

@@ -30,11 +30,7 @@ namespace Act.Framework.Notes
             t.Columns.Add("GroupIDs");
             t.Columns.Add("CompanyIDs");
             // The data file is read again for the notes: the table exists only now.
-            DataSet file = new DataSet("ActDatabase");
-            file.Tables.Add(t.Clone());
-            if (System.IO.File.Exists(store.Path)) file.ReadXml(store.Path, XmlReadMode.IgnoreSchema);
-            foreach (DataRow r in file.Tables[Table].Rows) t.ImportRow(r);
-            t.AcceptChanges();
+            store.ReadRows(t);
         }
 
         /// <summary>Writes a new note attached to the contacts, groups and companies given.</summary>
