@@ -114,7 +114,7 @@ Partial Public Class Activities
             Dim TypeGuids() As Integer
             ' The DataSet must contain a "Rules" table with "isEnabled" and "Key" columns; if
             ' it does not, the call fails into the catch below.
-            For Each drType As Data.DataRow In dsTypes.Tables("Rules").Rows
+            For Each drType As System.Data.DataRow In dsTypes.Tables("Rules").Rows
                 If drType("isEnabled") = "TRUE" Then
                     enumTypes = enumTypes + 1
                 End If
@@ -123,7 +123,7 @@ Partial Public Class Activities
             ' this gives an empty array (upper bound -1), not Nothing.
             ReDim TypeGuids(enumTypes - 1)
             Dim countTypes As Integer = 0
-            For Each drType As Data.DataRow In dsTypes.Tables("Rules").Rows
+            For Each drType As System.Data.DataRow In dsTypes.Tables("Rules").Rows
                 If drType("isEnabled") = "TRUE" Then
                     ' Key must convert with CInt; a non-numeric key throws, and the whole call
                     ' logs and returns Nothing.
@@ -134,14 +134,14 @@ Partial Public Class Activities
 
             Dim enumPriorities As Integer = 0
             Dim PriorityGuids() As Integer
-            For Each drPriority As Data.DataRow In dsPriorities.Tables("Rules").Rows
+            For Each drPriority As System.Data.DataRow In dsPriorities.Tables("Rules").Rows
                 If drPriority("isEnabled") = "TRUE" Then
                     enumPriorities = enumPriorities + 1
                 End If
             Next
             ReDim PriorityGuids(enumPriorities - 1)
             Dim countPriorities As Integer = 0
-            For Each drPriority As Data.DataRow In dsPriorities.Tables("Rules").Rows
+            For Each drPriority As System.Data.DataRow In dsPriorities.Tables("Rules").Rows
                 If drPriority("isEnabled") = "TRUE" Then
                     PriorityGuids(countPriorities) = CInt(drPriority("Key"))
                     countPriorities = countPriorities + 1
@@ -150,14 +150,14 @@ Partial Public Class Activities
 
             Dim enumUsers As Integer = 0
             Dim UserGuids() As Guid
-            For Each drUser As Data.DataRow In dsUsers.Tables("Rules").Rows
+            For Each drUser As System.Data.DataRow In dsUsers.Tables("Rules").Rows
                 If drUser("isEnabled") = "TRUE" Then
                     enumUsers = enumUsers + 1
                 End If
             Next
             ReDim UserGuids(enumUsers - 1)
             Dim countUsers As Integer = 0
-            For Each drUser As Data.DataRow In dsUsers.Tables("Rules").Rows
+            For Each drUser As System.Data.DataRow In dsUsers.Tables("Rules").Rows
                 If drUser("isEnabled") = "TRUE" Then
                     ' Key must hold a GUID string here, unlike the integer keys used for types
                     ' and priorities.

@@ -404,12 +404,12 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         If c.CompanyID.ToString <> "00000000-0000-0000-0000-000000000000" Then
                                             cm = Companies.GetCompanyByGuid(gHostFramework, c.CompanyID)
                                         End If
-                                        Dim da As Object = New Data.DataSet
+                                        Dim da As Object = New System.Data.DataSet
                                         da.Tables.Add(myData1.Tables(0).clone)
                                         ' Formulas run in ascending OrderID order, and rows whose
                                         ' Active column is not True are skipped. Only the first
                                         ' table of the formula file is used.
-                                        For Each R As Data.DataRow In myData1.Tables(0).Select("", "OrderID")
+                                        For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
                                                 Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, c, cm, Nothing, cp, Nothing, ACTData.ACTTableName.TBL_CONTACT, Nothing, Preferences)
                                             End If
@@ -479,9 +479,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 cm = c.GetOpportunities(Nothing, Nothing)(0)
                                             End If
                                         End If
-                                        Dim da As Object = New Data.DataSet
+                                        Dim da As Object = New System.Data.DataSet
                                         da.Tables.Add(myData1.Tables(0).clone)
-                                        For Each R As Data.DataRow In myData1.Tables(0).Select("", "OrderID")
+                                        For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
                                                 Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, c, Nothing, cm, Nothing, ACTData.ACTTableName.TBL_COMPANY, Nothing, Preferences)
                                             End If
@@ -537,9 +537,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 cm = c.GetOpportunities(Nothing, Nothing)(0)
                                             End If
                                         End If
-                                        Dim da As Object = New Data.DataSet
+                                        Dim da As Object = New System.Data.DataSet
                                         da.Tables.Add(myData1.Tables(0).clone)
-                                        For Each R As Data.DataRow In myData1.Tables(0).Select("", "OrderID")
+                                        For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
                                                 Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, Nothing, c, cm, Nothing, ACTData.ACTTableName.TBL_GROUP, Nothing, Preferences)
                                             End If
@@ -627,9 +627,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 cg = c.GetGroups(Nothing)(0)
                                             End If
                                         End If
-                                        Dim da As Object = New Data.DataSet
+                                        Dim da As Object = New System.Data.DataSet
                                         da.Tables.Add(myData1.Tables(0).clone)
-                                        For Each R As Data.DataRow In myData1.Tables(0).Select("", "OrderID")
+                                        For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
                                                 Try
                                                     Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, cm, cg, c, Nothing, ACTData.ACTTableName.TBL_OPPORTUNITY, Nothing, Preferences)
@@ -678,7 +678,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 ' reused for every product of every opportunity.
                                                 ' Each product gets the active product formulas in
                                                 ' OrderID order.
-                                                For Each R As Data.DataRow In prodc
+                                                For Each R As System.Data.DataRow In prodc
                                                     If R("Active") = True Then
                                                         Try
                                                             Math.CalculateMathRow(gHostApplication, gHostFramework, R, p, Nothing, gHostFramework.Products.OpportunityProductManager, Nothing, Nothing, Nothing, c, p, ACTData.ACTTableName.TBL_PRODUCTS, Me, Preferences)
@@ -803,9 +803,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                         co = c.GetOpportunities(Nothing)(0)
                                                     End If
                                                 End If
-                                                Dim da As Object = New Data.DataSet
+                                                Dim da As Object = New System.Data.DataSet
                                                 da.Tables.Add(myData1.Tables(0).Clone)
-                                                For Each R As Data.DataRow In myData1.Tables(0).Select("", "OrderID")
+                                                For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                                     If R("Active") = True Then
                                                         Try
                                                             Math.CalculateMathRow(gHostApplication, gHostFramework, R, c, entityManager, Nothing, cp, cm, cg, co, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing, Preferences)
@@ -882,10 +882,10 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 End If
                                             End If
                                             If doit Then
-                                                Dim da As Object = New Data.DataSet
+                                                Dim da As Object = New System.Data.DataSet
                                                 da.Tables.Add(myData1.Tables(0).clone)
-                                                Dim rows() As Data.DataRow = myData1.Tables(0).Select("", "OrderID")
-                                                For Each R As Data.DataRow In rows
+                                                Dim rows() As System.Data.DataRow = myData1.Tables(0).Select("", "OrderID")
+                                                For Each R As System.Data.DataRow In rows
                                                     If R("Active") = True Then
                                                         Dim pD As Decimal
                                                         Try

@@ -201,7 +201,7 @@ Partial Public Class CustomSubEntity
 
          dsPickListItems.ReadXml(PickListFile)
 
-         For Each PickListItemrow As Data.DataRow In dsPickListItems.Rows
+         For Each PickListItemrow As System.Data.DataRow In dsPickListItems.Rows
             ' Items whose Value IndexOf already finds are skipped, so importing the same file
             ' twice adds nothing the second time.
             If PickList.Items.IndexOf(PickListItemrow("Value")) = -1 Then

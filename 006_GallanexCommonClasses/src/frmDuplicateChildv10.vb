@@ -198,7 +198,7 @@ Public Class frmDuplicateChildv10
 
             ' This clears FieldDescriptor on every row of the first table before the schema is
             ' handed to NewSubEntity.
-            For Each row As Data.DataRow In Me.dsStructure.Tables(0).Rows
+            For Each row As System.Data.DataRow In Me.dsStructure.Tables(0).Rows
                 row("FieldDescriptor") = Nothing
             Next
 

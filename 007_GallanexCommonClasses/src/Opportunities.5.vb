@@ -41,7 +41,7 @@ Imports Act.Framework.MutableEntities
 
 Partial Public Class Opportunities
 
-    Public Shared Sub PopulateOpportunityDataRow(ByVal HostFramework As Act.Framework.ActFramework, ByRef cOpportunity As Opportunity, ByRef cRow As Data.DataRow, ByVal TablePrefix As String, ByVal RTFBox As RichTextBox)
+    Public Shared Sub PopulateOpportunityDataRow(ByVal HostFramework As Act.Framework.ActFramework, ByRef cOpportunity As Opportunity, ByRef cRow As System.Data.DataRow, ByVal TablePrefix As String, ByVal RTFBox As RichTextBox)
         Try
 
             If cOpportunity Is Nothing Then
@@ -287,12 +287,12 @@ Partial Public Class Opportunities
     ''' Deletes the rows belonging to the opportunity. A Nothing opportunity leaves the table
     ''' untouched.
     ''' </summary>
-    Public Shared Sub RemoveProductRows(ByRef cDataTable As Data.DataTable, ByRef cOpportunity As Opportunity)
+    Public Shared Sub RemoveProductRows(ByRef cDataTable As System.Data.DataTable, ByRef cOpportunity As Opportunity)
         Dim cGuid As New Guid
         If cOpportunity Is Nothing Then Exit Sub
         ' Every row must hold a Guid in ParentID. Otherwise the CType cast throws, and rows
         ' already marked stay deleted but uncommitted.
-        For Each r As Data.DataRow In cDataTable.Rows
+        For Each r As System.Data.DataRow In cDataTable.Rows
             If CType(r("ParentID"), Guid) = cOpportunity.ID Then
                 r.Delete()
             End If
@@ -305,7 +305,7 @@ Partial Public Class Opportunities
     ''' Fills a grid row from an opportunity product, fixed properties first and then custom fields.
     ''' The order matters because of the DBNull check below.
     ''' </summary>
-    Public Shared Sub PopulateProductRowGridExMutable(ByVal HostFramework As Act.Framework.ActFramework, ByRef cProductRow As Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As OpportunityProduct, ByVal Position As Int32)
+    Public Shared Sub PopulateProductRowGridExMutable(ByVal HostFramework As Act.Framework.ActFramework, ByRef cProductRow As System.Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As OpportunityProduct, ByVal Position As Int32)
         Try
             cProductRow.BeginEdit()
             cProductRow("ParentID") = cOpportunity.ID
@@ -362,7 +362,7 @@ Partial Public Class Opportunities
     ''' Sets the same fixed columns as the mutable version, without custom fields or AdjustedPrice.
     ''' Any failure reaches the caller.
     ''' </summary>
-    Public Shared Sub PopulateProductRowGridEx(ByRef cProductRow As Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As OpportunityProduct, ByVal Position As Int32)
+    Public Shared Sub PopulateProductRowGridEx(ByRef cProductRow As System.Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As OpportunityProduct, ByVal Position As Int32)
         Try
             cProductRow.BeginEdit()
             cProductRow("ParentID") = cOpportunity.ID
@@ -396,7 +396,7 @@ Partial Public Class Opportunities
     ''' discount, so DiscountPrice and SubTotal equal Price. For example, Price 25 gives SubTotal
     ''' 25. With no opportunity, ParentID and OpportunityID keep their prior values.
     ''' </summary>
-    Friend Shared Sub PopulateProductNewRowGridEx(ByRef cProductRow As Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As Product, ByVal Position As Int32)
+    Friend Shared Sub PopulateProductNewRowGridEx(ByRef cProductRow As System.Data.DataRow, ByRef cOpportunity As Opportunity, ByVal cProduct As Product, ByVal Position As Int32)
         Try
             cProductRow.BeginEdit()
             If Not cOpportunity Is Nothing Then

@@ -31,7 +31,7 @@ Public Class usrAppointmentInvitationStatus
         ActList = Activities.GetActivityListByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.AllInstances)
 
         '' create a data table and add rows. 
-        Dim dt As New Data.DataTable("UserTable")
+        Dim dt As New System.Data.DataTable("UserTable")
         ' Rows.Add below passes values by position, so column order here must match: tick, icon,
         ' status text, name, ID.
         dt.Columns.Add("isSelected", GetType(Boolean))

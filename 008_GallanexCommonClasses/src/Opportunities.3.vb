@@ -322,8 +322,8 @@ Partial Public Class Opportunities
             Throw ex
         End Try
     End Function
-    Public Shared Sub LineItemAdd(ByVal HostFramework As Act.Framework.ActFramework, ByVal ProductGuidString As String, ByVal cOpportunity As Opportunity, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal dtProducts As Data.DataTable)
-        Dim oArow As Data.DataRow
+    Public Shared Sub LineItemAdd(ByVal HostFramework As Act.Framework.ActFramework, ByVal ProductGuidString As String, ByVal cOpportunity As Opportunity, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal dtProducts As System.Data.DataTable)
+        Dim oArow As System.Data.DataRow
 
         Try
             ' Nothing means a blank line item; otherwise the string names the product to add.
