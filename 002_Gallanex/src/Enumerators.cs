@@ -397,14 +397,22 @@ public static class Enumerators
     {
         Button = 1,
         Event = 2,
-        Toolbar = 3
+        Toolbar = 3,
+        // The names the buttons give the same modes.
+        ButtonMode = Button,
+        EventMode = Event,
+        ToolbarMode = Toolbar
     }
 
     public enum AiMode
     {
         Research = 1,
         Design = 2,
-        Report = 3
+        Report = 3,
+        // The prompt modes PromptRepository stores (by name) that no folder declared; new values.
+        Analyze = 4,
+        Execute = 5,
+        Query = 6
     }
 
     public enum AiReportMode

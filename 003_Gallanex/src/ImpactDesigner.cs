@@ -2,7 +2,7 @@ using Act.Framework;
 using Act.UI;
 using CustomAIControls;
 using Gallanex.AI;
-using Gallanex.AI.Common.HelpersACTData;
+using static Gallanex.AI.Common.HelpersACTData;
 using System;
 using System.Drawing;
 using System.Windows.Forms;

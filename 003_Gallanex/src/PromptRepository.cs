@@ -1,4 +1,4 @@
-using Enumerators;
+using static Enumerators;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

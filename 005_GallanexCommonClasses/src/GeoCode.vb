@@ -8,7 +8,7 @@ Imports Act.Shared
 Imports System.Windows.Forms
 Imports Gallanex.Common.DocEngine.DocEngineMod
 
-Public Class GeoCode
+Partial Public Class GeoCode
     ''' <summary>
     ''' Builds a contact's business address as one query value for the geocoding URL. Missing
     ''' field values count as empty. A Nothing contact or any logged failure gives an empty
@@ -30,12 +30,12 @@ Public Class GeoCode
             Dim fldIsUser As ContactFieldDescriptor
             ' If a lookup returns Nothing, the GetValue call below throws, and the method logs
             ' it and returns an empty string.
-            fldStreet = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_LINE1", HostFramework)
-            fldCIty = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_CITY", HostFramework)
-            fldState = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_STATE", HostFramework)
-            fldSPostCode = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_POSTALCODE", HostFramework)
-            fldCountry = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_COUNTRYNAME", HostFramework)
-            fldIsUser = GetContactFieldDescriptorByANY("TBL_CONTACT.ISUSER", HostFramework)
+            fldStreet = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_LINE1", HostFramework)
+            fldCIty = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_CITY", HostFramework)
+            fldState = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_STATE", HostFramework)
+            fldSPostCode = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_POSTALCODE", HostFramework)
+            fldCountry = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_COUNTRYNAME", HostFramework)
+            fldIsUser = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.ISUSER", HostFramework)
 
             Street = CType(fldStreet.GetValue(Contact), String)
             City = CType(fldCIty.GetValue(Contact), String)
@@ -120,12 +120,12 @@ Public Class GeoCode
             Dim fldSPostCode As CompanyFieldDescriptor
             Dim fldCountry As CompanyFieldDescriptor
             Dim fldIsUser As CompanyFieldDescriptor
-            fldStreet = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_LINE1", HostFramework)
-            fldCIty = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_CITY", HostFramework)
-            fldState = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_STATE", HostFramework)
-            fldSPostCode = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_POSTALCODE", HostFramework)
-            fldCountry = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_COUNTRYNAME", HostFramework)
-            fldIsUser = GetCompanyFieldDescriptorByANY("TBL_COMPANY.ISUSER", HostFramework)
+            fldStreet = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_LINE1", HostFramework)
+            fldCIty = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_CITY", HostFramework)
+            fldState = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_STATE", HostFramework)
+            fldSPostCode = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_POSTALCODE", HostFramework)
+            fldCountry = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_COUNTRYNAME", HostFramework)
+            fldIsUser = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.ISUSER", HostFramework)
 
             Street = CType(fldStreet.GetValue(Company), String)
             City = CType(fldCIty.GetValue(Company), String)
@@ -300,11 +300,11 @@ Public Class GeoCode
                 Dim fldState As CompanyFieldDescriptor
                 Dim fldSPostCode As CompanyFieldDescriptor
                 Dim fldCountry As CompanyFieldDescriptor
-                fldStreet = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_LINE1", HostFramework)
-                fldCIty = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_CITY", HostFramework)
-                fldState = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_STATE", HostFramework)
-                fldSPostCode = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_POSTALCODE", HostFramework)
-                fldCountry = GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_COUNTRYNAME", HostFramework)
+                fldStreet = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_LINE1", HostFramework)
+                fldCIty = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_CITY", HostFramework)
+                fldState = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_STATE", HostFramework)
+                fldSPostCode = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_POSTALCODE", HostFramework)
+                fldCountry = Companies.GetCompanyFieldDescriptorByANY("TBL_COMPANY.BUSINESS_COUNTRYNAME", HostFramework)
                 Dim AddressToCheck As String = String.Empty
                 AddressToCheck = GetCompanyAddress(company, fldStreet, fldCIty, fldState, fldSPostCode, fldCountry)
                 If AddressToCheck <> String.Empty Then
@@ -440,11 +440,11 @@ Public Class GeoCode
                 Dim fldState As ContactFieldDescriptor
                 Dim fldSPostCode As ContactFieldDescriptor
                 Dim fldCountry As ContactFieldDescriptor
-                fldStreet = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_LINE1", HostFramework)
-                fldCIty = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_CITY", HostFramework)
-                fldState = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_STATE", HostFramework)
-                fldSPostCode = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_POSTALCODE", HostFramework)
-                fldCountry = GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_COUNTRYNAME", HostFramework)
+                fldStreet = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_LINE1", HostFramework)
+                fldCIty = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_CITY", HostFramework)
+                fldState = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_STATE", HostFramework)
+                fldSPostCode = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_POSTALCODE", HostFramework)
+                fldCountry = Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.BUSINESS_COUNTRYNAME", HostFramework)
                 Dim AddressToCheck As String = String.Empty
                 AddressToCheck = GetContactAddress(contact, fldStreet, fldCIty, fldState, fldSPostCode, fldCountry)
                 If AddressToCheck <> String.Empty Then
@@ -627,7 +627,7 @@ Public Class GeoCode
     Public Shared Function ToTimestamp(ByVal [date] As DateTime) As Double
         Dim epoch = New DateTime(1970, 1, 1, 0, 0, 0, 0)
         Dim diff = [date].ToUniversalTime() - epoch
-        Return Math.Floor(diff.TotalSeconds)
+        Return System.Math.Floor(diff.TotalSeconds)
     End Function
     Public Shared Function GeocodeAddFields(HostFramework As ActFramework, contactList As ContactList, PostalCodeFileCulture As String) As Boolean
         Try
@@ -677,9 +677,9 @@ Public Class GeoCode
                 ofrmProgressBarDual.Show()
                 ofrmProgressBarDual.Invalidate()
                 Application.DoEvents()
-                Dim LongFieldDescriptor As ContactFieldDescriptor = GetContactFieldDescriptorByANY("Longitude", HostFramework)
-                Dim LatiFieldDescriptor As ContactFieldDescriptor = GetContactFieldDescriptorByANY("Latitude", HostFramework)
-                Dim utcFieldDescriptor As ContactFieldDescriptor = GetContactFieldDescriptorByANY("UniversalTimeCoordinate", HostFramework)
+                Dim LongFieldDescriptor As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Longitude", HostFramework)
+                Dim LatiFieldDescriptor As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Latitude", HostFramework)
+                Dim utcFieldDescriptor As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("UniversalTimeCoordinate", HostFramework)
                 If LongFieldDescriptor IsNot Nothing And LatiFieldDescriptor IsNot Nothing And utcFieldDescriptor IsNot Nothing Then
                     Dim useContactList As ContactList = contactList
                     Dim crtCriteriaColumn As CriteriaColumn
@@ -697,7 +697,7 @@ Public Class GeoCode
                         useContactList = contactList
                     End If
                     Dim PostCodeField As ContactFieldDescriptor
-                    PostCodeField = GetContactFieldDescriptorByANY("BUSINESS_POSTALCODE", HostFramework)
+                    PostCodeField = Contacts.GetContactFieldDescriptorByANY("BUSINESS_POSTALCODE", HostFramework)
                     Dim FieldsAreReady As Boolean = False
                     For Each objFI As System.IO.FileInfo In New IO.DirectoryInfo(Application.StartupPath & "\Plugins\Gallanex Computing\GeoCodes\").GetFiles("*.csv")
                         FieldsAreReady = GeocodeUpdateOneContact(HostFramework, objFI.Name, useContactList, PostCodeField, False, LongFieldDescriptor, LatiFieldDescriptor, utcFieldDescriptor, PostalCodeFileCulture, ofrmProgressBarDual)

@@ -411,7 +411,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         ' table of the formula file is used.
                                         For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
-                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, c, cm, Nothing, cp, Nothing, ACTData.ACTTableName.TBL_CONTACT, Nothing, Preferences)
+                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, c, cm, Nothing, cp, Nothing, ACTData.ACTTableName.TBL_CONTACT, Nothing)
                                             End If
                                         Next
                                     Catch ex As Exception
@@ -483,7 +483,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         da.Tables.Add(myData1.Tables(0).clone)
                                         For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
-                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, c, Nothing, cm, Nothing, ACTData.ACTTableName.TBL_COMPANY, Nothing, Preferences)
+                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, c, Nothing, cm, Nothing, ACTData.ACTTableName.TBL_COMPANY, Nothing)
                                             End If
                                         Next
                                     Catch ex As Exception
@@ -541,7 +541,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         da.Tables.Add(myData1.Tables(0).clone)
                                         For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
-                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, Nothing, c, cm, Nothing, ACTData.ACTTableName.TBL_GROUP, Nothing, Preferences)
+                                                Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, Nothing, c, cm, Nothing, ACTData.ACTTableName.TBL_GROUP, Nothing)
                                             End If
                                         Next
                                     Catch ex As Exception
@@ -632,7 +632,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                             If R("Active") = True Then
                                                 Try
-                                                    Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, cm, cg, c, Nothing, ACTData.ACTTableName.TBL_OPPORTUNITY, Nothing, Preferences)
+                                                    Math.CalculateMathRow(gHostApplication, gHostFramework, R, Nothing, Nothing, Nothing, cp, cm, cg, c, Nothing, ACTData.ACTTableName.TBL_OPPORTUNITY, Nothing)
 
                                                 Catch ex As Exception
                                                     CountErrors += 1
@@ -681,7 +681,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 For Each R As System.Data.DataRow In prodc
                                                     If R("Active") = True Then
                                                         Try
-                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, p, Nothing, gHostFramework.Products.OpportunityProductManager, Nothing, Nothing, Nothing, c, p, ACTData.ACTTableName.TBL_PRODUCTS, Me, Preferences)
+                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, p, Nothing, gHostFramework.Products.OpportunityProductManager, Nothing, Nothing, Nothing, c, p, ACTData.ACTTableName.TBL_PRODUCTS, Me)
 
                                                         Catch ex As Exception
                                                             CountErrors += 1
@@ -808,7 +808,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 For Each R As System.Data.DataRow In myData1.Tables(0).Select("", "OrderID")
                                                     If R("Active") = True Then
                                                         Try
-                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, c, entityManager, Nothing, cp, cm, cg, co, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing, Preferences)
+                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, c, entityManager, Nothing, cp, cm, cg, co, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing)
                                                         Catch ex As Exception
                                                             CountErrors += 1
                                                             Dim fs1 As New StreamWriter(gStrPreferenceFolder & "MathLog.txt", True)
@@ -889,7 +889,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                     If R("Active") = True Then
                                                         Dim pD As Decimal
                                                         Try
-                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, c, entityManager, Nothing, cp, cm, cg, co, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing, Preferences)
+                                                            Math.CalculateMathRow(gHostApplication, gHostFramework, R, c, entityManager, Nothing, cp, cm, cg, co, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing)
                                                         Catch ex As Exception
                                                             CountErrors += 1
                                                             Dim fs1 As New StreamWriter(gStrPreferenceFolder & "MathLog.txt", True)

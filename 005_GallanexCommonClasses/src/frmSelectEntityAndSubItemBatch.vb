@@ -97,7 +97,7 @@ Public Class frmSelectEntityAndSubItemBatch
       uiBtnAddSelected.Enabled = True
       If cEntityName <> String.Empty Then
 
-        Me.usrViewGeneric1 = New usrViewGeneric(Me.HostApplication, HostFramework, Nothing, GallanexEnumorators.EntityViewMode.None, GallanexEnumorators.EntityTabMode.Hidden, Nothing, ACTData.ACTTableName.TBL_CUSTOM, cEntityName, Preferences, True, String.Empty, String.Empty, "AttachTO_" & cEntityName)
+        Me.usrViewGeneric1 = New usrViewGeneric(Me.HostApplication, HostFramework, Nothing, GallanexEnumorators.EntityViewMode.None, GallanexEnumorators.EntityTabMode.Hidden, Nothing, ACTData.ACTTableName.TBL_CUSTOM, cEntityName, Preferences, True, String.Empty, String.Empty, "AttachTO_" & cEntityName, GallanexEnumorators.HostApplicationType.Act)
         Me.usrViewGeneric1.Visible = True
         pnlView.Controls.Add(usrViewGeneric1)
         usrViewGeneric1.RefreshFirstTime()

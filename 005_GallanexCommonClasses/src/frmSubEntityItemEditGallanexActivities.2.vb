@@ -210,7 +210,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 , ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 RaiseEvent CustomSubEntityIsDirty(cObject, oEventArgs)
             End If
-            Me.usrPanelNavBarV2.isDirty = value
+            usrPanelNavBarV2.isDirty = value
         End Set
     End Property
 
@@ -438,7 +438,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ' same path. This happens before the existence check below decides whether a layout
             ' can be loaded.
             If Activities.InstallTemplates(Me.DLYLayoutFileName, Me.ActivityTemplate.Type.Name.ToString.ToUpper()) = String.Empty Then
-                Dim DesignerLPS As New Gallanex.UI.Designer.DesignerShell(Me.DLYLayoutFileName, Me, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
+                Dim DesignerLPS As New Gallanex.UI.Designer.DesignerShell(Me.DLYLayoutFileName, Me, ACTData.ACTTableName.TBL_ACTIVITY, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
             End If
 
             If System.IO.File.Exists(Me.DLYLayoutFileName) Then
@@ -601,7 +601,7 @@ Public Sub New(ByVal HostApplication As ActApplication _
 
 
         If Activities.InstallTemplates(Me.DLYLayoutFileName, Me.Activity.Type.Name.ToString.ToUpper()) = String.Empty Then
-            Dim DesignerLPS As New Gallanex.UI.Designer.DesignerShell(Me.DLYLayoutFileName, Me, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
+            Dim DesignerLPS As New Gallanex.UI.Designer.DesignerShell(Me.DLYLayoutFileName, Me, ACTData.ACTTableName.TBL_ACTIVITY, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
         End If
 
         ' Without this file, no links are attached and SetBinding is skipped, leaving only the

@@ -27,7 +27,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ' Loaded on the first call and cached for the life of the form, so later edits to
             ' the math functions are not seen here.
             If oDSMathFunctions Is Nothing Then oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(EntityName)
-            Dim Field As CustomEntityFieldDescriptor = Gallanex.Common.Utilities.CustomSubEntity.GetFieldDescriptorByANYString(sFieldName, EntityManager)
+            Dim Field As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(sFieldName, EntityManager)
 
             If Not Field Is Nothing Then
 
@@ -233,10 +233,10 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                     RaiseEvent CustomSubEntitySave(EntityBindingSource.Current, CustomEntityEvent)
                     ' The item's flag is cleared after a successful save and set when a
                     ' listener cancels.
-                    Me.Item(EntityBindingSource.Current) = False
+                    Me.isDirty(EntityBindingSource.Current) = False
                     Return True
                 Else
-                    Me.Item(EntityBindingSource.Current) = True
+                    Me.isDirty(EntityBindingSource.Current) = True
                     Return False
 
                 End If

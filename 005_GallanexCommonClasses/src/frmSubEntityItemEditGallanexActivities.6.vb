@@ -31,7 +31,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
     ''' <summary>
     ''' Supplies field descriptors used to mirror Private and Cleared into the sub-entity record.
     ''' </summary>
-    Private WithEvents EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
+    ' The backing field of .2's EntityManager property (the two parts named it both).
+    Private WithEvents _EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex)
 
 #End Region
 
@@ -76,8 +77,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ElseIf TypeOf cControl Is AttachedToTextContact Then
                 ' Only kept in a field; this method does not apply it to the activity.
                 NonUsersList = CType(cControl, AttachedToTextContact).EntityBindingSource.Current.getContacts(Nothing)
-            ElseIf TypeOf cControl Is ACTUsersInvitationList Then
-                UserList = CType(cControl, ACTUsersInvitationList).getUsers(Nothing)
+            ElseIf TypeOf cControl Is CustomControls.ACTUsersInvitationList Then
+                UserList = CType(cControl, CustomControls.ACTUsersInvitationList).AttachedUserList
 
             ElseIf TypeOf cControl Is AttachedToContacts Then
 
@@ -290,7 +291,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                                 ' A new attachment is only created when the path exists on disk. A
                                 ' linked picker assigns nothing.
-                                Dim selectedfile = CType(CType(cControl, FilePickerGallanex), TextBox).Text
+                                Dim selectedfile = CType(cControl, FilePickerGallanex).Text
                                 If System.IO.File.Exists(selectedfile) Then
                                     Dim newAttachment As Attachment = HostFramework.SupplementalFileManager.CreateAttachment(AttachmentMate.Activity, selectedfile, selectedfile, False)
 
@@ -454,7 +455,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             entity = GetEntityName()
 
-            Dim newForm As New Gallanex.UI.Designer.DesignerShell(DLYLayoutFileName, Me, entity, HostApplication, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, entity), False, False)
+            Dim newForm As New Gallanex.UI.Designer.DesignerShell(DLYLayoutFileName, Me, ACTData.ACTTableName.TBL_ACTIVITY, entity, HostApplication, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, entity), False, False)
 
 
             Me.Hide()

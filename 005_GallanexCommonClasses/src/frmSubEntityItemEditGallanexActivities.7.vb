@@ -365,16 +365,16 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             Select Case Mode
                 Case MathMode.FieldChanged
-                    Math.CalculateValueChanged(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me, PreferencesNetwork)
+                    Math.CalculateValueChanged(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me)
                 Case MathMode.FormClose
-                    Math.CalcuateOnFormClose(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me, PreferencesNetwork)
+                    Math.CalcuateOnFormClose(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me)
                 Case MathMode.FormOpen
-                    Math.CalcuateOnFormOpen(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me, PreferencesNetwork)
+                    Math.CalcuateOnFormOpen(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me)
                 Case MathMode.All
                     ' All runs every row of the first table in row order, regardless of each
                     ' formula's trigger.
                     For Each oRow As DataRow In oDSMathFunctions.Tables(0).Rows
-                        Math.CalculateMathRow(HostApplication, HostFramework, oRow, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me, PreferencesNetwork)
+                        Math.CalculateMathRow(HostApplication, HostFramework, oRow, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Me)
                     Next
             End Select
 
@@ -412,7 +412,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ' the current record.
             Dim oCustomFieldItem As Object = CustomSubEntity.GetFieldDescriptorByAlias(ACTField, EntityManager)
 
-            Math.CalculateValueChanged(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, oCustomFieldItem, ACTData.ACTTableName.TBL_CUSTOM, Me, PreferencesNetwork)
+            Math.CalculateValueChanged(HostApplication, HostFramework, oDSMathFunctions, EntityBindingSource.Current, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, oCustomFieldItem, ACTData.ACTTableName.TBL_CUSTOM, Me)
 
         Catch ex As Exception
             LogError.Write(ex, "CalculateMathFunctions:2")

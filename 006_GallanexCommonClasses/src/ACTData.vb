@@ -266,6 +266,9 @@ Public Class ACTData
         CustomEntitySecond = 280
         CustomEntityThird = 281
         CustomEntityForth = 282
+        ' Names the designer (034: its formula list, the quick-properties table choice) passes; new values.
+        Templates = 283
+        eCustomTable = 284
     End Enum
 
     ''' <summary>
@@ -285,6 +288,12 @@ Public Class ACTData
                 Case ACTTableName.TBL_NOTE : Return "TBL_NOTE"
                 Case ACTTableName.TBL_OPPORTUNITY : Return "TBL_OPPORTUNITY"
                 Case ACTTableName.TBL_PRODUCTS : Return "TBL_PRODUCTS"
+                ' The entity names other parts pass for the same tables (Toolkit's Math matches a
+                ' formula field's table against them; without these its field loop found no table).
+                Case ACTTableName.Contact, ACTTableName.Contacts, ACTTableName.ACTContact : Return "TBL_CONTACT"
+                Case ACTTableName.Company, ACTTableName.Companies, ACTTableName.ACTCompany : Return "TBL_COMPANY"
+                Case ACTTableName.Group, ACTTableName.Groups : Return "TBL_GROUP"
+                Case ACTTableName.Opportunity, ACTTableName.Opportunities : Return "TBL_OPPORTUNITY"
                 ' NONE, the link tables, the lists and TBL_CUSTOMPARENT all get the same text
                 ' as TBL_ACTIVITY, trailing space included.
                 Case Else : Return "ACTIVITY "

@@ -426,7 +426,7 @@ Partial Public Class Activities
             ' of the row is still filled.
             Try
                 Dim cDetails As String = cActivity.Details
-                cDetails = Gallanex.Common.RTF.ConvertMEMOtoASC(cDetails, RTFBox)
+                cDetails = RTF.ConvertMEMOtoASC(cDetails, RTFBox)
                 cRow("ACTIVITY Details") = cDetails
 
                 If cRow.Table.Columns("ACTIVITY DetailsIcon") IsNot Nothing Then
@@ -458,7 +458,7 @@ Partial Public Class Activities
                                     ' storing.
                                     If cFieldDescriptor.ACTFieldType = 5 Then 'memo
                                         Dim cDetailsString As String = cFieldDescriptor.GetValue(ProjectSubEntity)
-                                        cDetailsString = Gallanex.Common.RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
+                                        cDetailsString = RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
 
                                         cRow(EntityManagerProject.ManagedEntity.Name & " " & cFieldDescriptor.DisplayName) = cDetailsString
                                     Else
@@ -492,7 +492,7 @@ Partial Public Class Activities
                             Try
                                 If cFieldDescriptor.ACTFieldType = 5 Then 'memo
                                     Dim cDetailsString As String = cFieldDescriptor.GetValue(ActivityEntendedSubEntity)
-                                    cDetailsString = Gallanex.Common.RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
+                                    cDetailsString = RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
 
                                     cRow(EntityManagerActivityEntended.ManagedEntity.Name & " " & cFieldDescriptor.DisplayName) = cDetailsString
                                 Else
@@ -539,12 +539,12 @@ Partial Public Class Activities
                         cRow("HISTORY Type") = cHistory.HistoryType.ClearType.ToString
                         cRow("HISTORY Type Description") = cHistory.HistoryType.Description
                         Dim cHistoryDetails As String = cHistory.Details
-                        cHistoryDetails = Gallanex.Common.RTF.ConvertMEMOtoASC(cHistoryDetails, RTFBox)
+                        cHistoryDetails = RTF.ConvertMEMOtoASC(cHistoryDetails, RTFBox)
                         cRow("HISTORY Details") = cHistoryDetails
                         cRow("HISTORY CreateDate") = cHistory.CreateDate
                         cRow("HISTORY CreateUserName") = cHistory.CreateUserName
                         Dim cRegarding As String = cHistory.Regarding
-                        cRegarding = Gallanex.Common.RTF.ConvertMEMOtoASC(cRegarding, RTFBox)
+                        cRegarding = RTF.ConvertMEMOtoASC(cRegarding, RTFBox)
                         cRow("HISTORY Regarding") = cRegarding
                         For Each cFieldDescriptor As Act.Framework.Histories.HistoryFieldDescriptor In HostFramework.Histories.GetFieldDescriptors
                             If cRow.Table.Columns("HISTORY " & cFieldDescriptor.DisplayName) IsNot Nothing Then
@@ -552,7 +552,7 @@ Partial Public Class Activities
                                 ' RTF to plain text. "Size" is stored as its string form.
                                 If cFieldDescriptor.ACTFieldType = 5 Or cFieldDescriptor.DisplayName = "Details" Then
                                     Dim cDetailsString As String = cFieldDescriptor.GetValue(cHistory)
-                                    cDetailsString = Gallanex.Common.RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
+                                    cDetailsString = RTF.ConvertMEMOtoASC(cDetailsString, RTFBox)
                                     cRow("HISTORY " & cFieldDescriptor.DisplayName) = cDetailsString
                                 Else
                                     If cFieldDescriptor.DisplayName = "Size" Then

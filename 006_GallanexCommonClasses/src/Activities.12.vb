@@ -108,8 +108,8 @@ Partial Public Class Activities
 				' Keeps the date part and adds the time of day rounded up to the next
 				' 10-minute mark. For example, 9:01 becomes 9:10, 9:10 stays 9:10, and 9:11
 				' becomes 9:20. The end time is set to the same value.
-				cRow.Item("ACTIVITY OccurTime") = DateTime.Parse(cFieldDescrip.GetValue(oContact).date).AddMinutes(Math.Ceiling(cFieldDescrip.GetValue(oContact).TimeOfDay.TotalMinutes / 10) * 10)
-				cRow.Item("ACTIVITY OccurEndTime") = DateTime.Parse(cFieldDescrip.GetValue(oContact).date).AddMinutes(Math.Ceiling(cFieldDescrip.GetValue(oContact).TimeOfDay.TotalMinutes / 10) * 10)
+				cRow.Item("ACTIVITY OccurTime") = DateTime.Parse(cFieldDescrip.GetValue(oContact).date).AddMinutes(System.Math.Ceiling(cFieldDescrip.GetValue(oContact).TimeOfDay.TotalMinutes / 10) * 10)
+				cRow.Item("ACTIVITY OccurEndTime") = DateTime.Parse(cFieldDescrip.GetValue(oContact).date).AddMinutes(System.Math.Ceiling(cFieldDescrip.GetValue(oContact).TimeOfDay.TotalMinutes / 10) * 10)
 			End If
 
 			cRow.Item("ACTIVITY Priority") = "Event"

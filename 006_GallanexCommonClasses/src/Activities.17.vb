@@ -430,7 +430,7 @@ Partial Public Class Activities
     Public Shared Sub AddColumnsForDefaultLayout(ByVal HostFramework As ActFramework, ByVal GridEx As Janus.Windows.GridEX.GridEX, ByVal lVisible As Boolean)
         Try
 
-            GridExColumnCreate(GridEx, FieldDataType.BOOL, "ACTIVITY", "IsCleared", "IsCleared", "Cleared", lVisible)
+            GridExColumnCreate(GridEx, FieldDataType.Boolean, "ACTIVITY", "IsCleared", "IsCleared", "Cleared", lVisible)
             If GridEx.RootTable.Columns("ACTIVITY IsCleared") IsNot Nothing And lVisible = True Then GridEx.RootTable.Columns("ACTIVITY IsCleared").Width = 55
 
             GridExColumnCreate(GridEx, FieldDataType.STRING, "ACTIVITY", "TypeName", "TypeName", "Type", lVisible)

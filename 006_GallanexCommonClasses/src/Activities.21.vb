@@ -417,7 +417,7 @@ Partial Public Class Activities
                 iCounter += 1
             Next
 
-            Dim group As Act.Framework.Groups.Group() = HostFramework.Groups.GetGroupsByID(Nothing, oguidArray)
+            Dim group As Act.Framework.Groups.GroupList = HostFramework.Groups.GetGroupsByID(Nothing, oguidArray)
 
             Activity.SetGroups(group)
 
@@ -446,10 +446,10 @@ Partial Public Class Activities
             End If
 
 
-            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, Views.frmSelectGroupCompany.DialogModes.groupcontactgroups)
+            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
             dialog.SelectedGroups = currentGroups
 
-            dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Group
+            dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Groups
 
             If dialog.ShowDialog() = DialogResult.OK Then
                 Return dialog.SelectedGroups
@@ -512,10 +512,10 @@ Partial Public Class Activities
             End If
 
 
-            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, Views.frmSelectGroupCompany.DialogModes.groupcontactcompanies)
+            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
             dialog.SelectedCompanies = currentCompanies
 
-            dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Company
+            dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Companies
 
             If dialog.ShowDialog() = DialogResult.OK Then
                 Return dialog.SelectedCompanies

@@ -32,6 +32,28 @@ Partial Public Class Activities
         ACT
         Impact
         Mobile
+        ' Styles the views name that no folder declares; new values, none equal to an existing
+        ' member's, so EditActivity gives them to the extended edit form (its Case Else).
+        Modal = 3
+        Classic = 4
+        AllFields = 5
+        [Default] = 6
+        AllTabs = 7
+        [New] = 8
+        NewNoCustom = 9
+        notshow = 10
+        [ReadOnly] = 11
+        Impact_DefaultBlank = 12
+        Dialog = 13
+        Simple = 14
+        ES_FULL_DIALOG = 15
+        New_Window = 16
+        New_Inline = 17
+        AddNewSlim = 18
+        [Private] = 19
+        Modeless = 20
+        Form = 21
+        Dialogue = 22
     End Enum
     Public Delegate Sub EventHandlerEntity(ByVal Activity As Act.Framework.Activities.Activity)
     ''' <summary>
@@ -73,7 +95,7 @@ Partial Public Class Activities
             Dim cEntityListActivityExtened As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
             ' If creation failed, a Nothing record is passed here, and the form is bound to
             ' whatever list results.
-            cEntityListActivityExtened = Act.Framework.CustomEntities.CustomSubEntity.GetCustomSubEntityAsCustomEntityList(SubEntityActivityExtended, cEntityManagerExtended)
+            cEntityListActivityExtened = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityAsCustomEntityList(SubEntityActivityExtended, cEntityManagerExtended)
 
             Dim EntityBindingSource As New System.Windows.Forms.BindingSource
             EntityBindingSource.DataSource = cEntityListActivityExtened
@@ -87,7 +109,7 @@ Partial Public Class Activities
                 PreferenceFolderPref = GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\"
                 PreferenceFolderWorkgroup = HostFramework.SupplementalFileManager.Workgroup.Path.ToString
                 PreferenceView = New Preferences_View(PreferenceFolderPref, PreferenceFolderWorkgroup, HostFramework.CurrentDatabase, ACTData.GALLANEX_EXTENDED_ACTIVITY, True, String.Empty)
-                PreferenceImpact = New Gallanex.Common.Utilities.Preferences_Impact(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\",
+                PreferenceImpact = New Gallanex.Common.Classes.Preferences_Impact(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\",
                                                                                HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
                 If EditStyle = EditStyle.Mobile Then
                     ' The layout file name comes from the activity type name with spaces made
@@ -173,8 +195,8 @@ Partial Public Class Activities
             If Activity Is Nothing Then Return True
 
             ' Callers may pass Nothing for either manager. Both are resolved here before use.
-            If cEntityManagerExtended Is Nothing Then cEntityManagerExtended = Act.Framework.CustomEntities.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
-            If cEntityManagerRelation Is Nothing Then cEntityManagerRelation = Act.Framework.CustomEntities.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+            If cEntityManagerExtended Is Nothing Then cEntityManagerExtended = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            If cEntityManagerRelation Is Nothing Then cEntityManagerRelation = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
             Dim SubEntityActivityExtended As Gallanex.Common.Classes.CustomSubEntityGallanex = Nothing
             ' If no extended entity manager can be found even after the lookup, the standard
             ' Act dialog is used instead.
@@ -216,7 +238,7 @@ Partial Public Class Activities
                         ' ChildEntityID must hold a GUID string. A malformed or null value
                         ' throws in New Guid, which leaves the record Nothing so the step
                         ' below creates one.
-                        SubEntityActivityExtended = Act.Framework.CustomEntities.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(dr.Item("ChildEntityID").ToString), cEntityManagerExtended)
+                        SubEntityActivityExtended = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(dr.Item("ChildEntityID").ToString), cEntityManagerExtended)
                     Catch ex As Exception
                         Gallanex.Common.Utilities.LogError.Write(ex, "EditActivityExtened:dr NOT Nothing")
                     End Try
@@ -240,7 +262,7 @@ Partial Public Class Activities
 
                 Dim cEntityListActivities As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
                 Try
-                    cEntityListActivities = Act.Framework.CustomEntities.CustomSubEntity.GetCustomSubEntityAsCustomEntityList(SubEntityActivityExtended, cEntityManagerExtended)
+                    cEntityListActivities = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityAsCustomEntityList(SubEntityActivityExtended, cEntityManagerExtended)
                 Catch ex As Exception
                     Gallanex.Common.Utilities.LogError.Write(ex, "EditActivityExtened:cEntityListActivities")
                 End Try
@@ -262,7 +284,7 @@ Partial Public Class Activities
                     PreferenceFolderPref = GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\"
                     PreferenceFolderWorkgroup = HostFramework.SupplementalFileManager.Workgroup.Path.ToString
                     PreferenceView = New Preferences_View(PreferenceFolderPref, PreferenceFolderWorkgroup, HostFramework.CurrentDatabase, ACTData.GALLANEX_EXTENDED_ACTIVITY, True, String.Empty)
-                    PreferenceImpact = New Gallanex.Common.Utilities.Preferences_Impact(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\",
+                    PreferenceImpact = New Gallanex.Common.Classes.Preferences_Impact(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\",
                                                                                            HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
                     If EditStyle = EditStyle.Mobile Then
                         ' This uses the same naming rule as the template overload. The folder

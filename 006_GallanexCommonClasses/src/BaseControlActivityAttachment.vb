@@ -315,9 +315,9 @@ Public Class BaseControlActivityAttachment
             ' drops by 25.5, so the default border (141, 179, 226) becomes (116, 154, 200) after
             ' CType rounds halves to even. Math.Min caps each channel at 255 and the IIf checks
             ' floor it at 0; alpha is kept.
-            Dim red As Integer = CType(Math.Min(255, inColor.R + 255 * inAmount), Integer)
-            Dim green As Integer = CType(Math.Min(255, inColor.G + 255 * inAmount), Integer)
-            Dim blue As Integer = CType(Math.Min(255, inColor.B + 255 * inAmount), Integer)
+            Dim red As Integer = CType(System.Math.Min(255, inColor.R + 255 * inAmount), Integer)
+            Dim green As Integer = CType(System.Math.Min(255, inColor.G + 255 * inAmount), Integer)
+            Dim blue As Integer = CType(System.Math.Min(255, inColor.B + 255 * inAmount), Integer)
             Return Color.FromArgb(inColor.A, CType(IIf(red > 0, red, 0), Integer), CType(IIf(green > 0, green, 0), Integer), CType(IIf(blue > 0, blue, 0), Integer))
 
         Catch ex As Exception

@@ -411,7 +411,7 @@ Public Class Companies
             ' is used to preselect companies.
             Dim frmSelectGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, sEntityType)
             frmSelectGroupCompany.SelectedCompanies = cCompanyList
-            frmSelectGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Company
+            frmSelectGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
             If frmSelectGroupCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Return frmSelectGroupCompany.SelectedCompanies
             End If
@@ -597,7 +597,7 @@ Found:
             Dim companycol As CriteriaColumn = HostFramework.Lookups.GetCriteriaColumn(GetCompanyFieldDescriptorByANY("Name", HostFramework))
 
             ' This builds a single criterion that the Name field equals companyName.
-            Dim affiliatelookup As CompanyLookup = HostFramework.Lookups.LookupCompaniesReplace(New Act.Framework.Lookups.Criteria() {New Act.Framework.Lookups.Criteria(LogicalOperator.And, 1, 1, companycol, OperatorEnum.Equal, companyName)})
+            Dim affiliatelookup As CompanyLookup = HostFramework.Lookups.LookupCompaniesReplace(New Act.Framework.Lookups.Criteria() {New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 1, companycol, OperatorEnum.Equal, companyName)})
 
             Dim affiliates As CompanyList = affiliatelookup.GetCompanies(Nothing)
             Dim AffiliateCount As Integer = affiliates.Count

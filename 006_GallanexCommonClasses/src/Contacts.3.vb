@@ -39,7 +39,7 @@ Partial Public Class Contacts
         cHistory = Nothing
         ' A null result marks the row as a new history, and only new histories get their fields
         ' filled from the row.
-        cHistory = Gallanex.Common.Classes.Histories.GetHistoryByGuidForRestore(HostFramework, r.Item("HISTORYID"))
+        cHistory = Gallanex.Common.Classes.Histories.GetHistoryByGuid(HostFramework, r.Item("HISTORYID"))
         If cHistory Is Nothing Then
           bNewHistory = True
           ' HostApplication is typed Object, so this call is late-bound and resolved at run

@@ -249,7 +249,7 @@ Partial Public Class Contacts
                            oResult = ""
                        Else
                            ' HTML field values are turned into plain text before merging.
-                           oResult = Utilities.RTF.ConvertRTFtoTXT(sValue, Nothing)
+                           oResult = RTF.ConvertRTFtoTXT(sValue, Nothing)
                        End If
 
                    Case Act.Framework.Database.FieldDataType.Integer
@@ -425,7 +425,7 @@ Partial Public Class Contacts
                        If sValue = Nothing Then
                            oResult = "String.Empty"
                        Else
-                           oResult = """" & Utilities.RTF.ConvertRTFtoTXT(sValue, Nothing) & """"
+                           oResult = """" & RTF.ConvertRTFtoTXT(sValue, Nothing) & """"
                        End If
 
                    Case Act.Framework.Database.FieldDataType.Integer

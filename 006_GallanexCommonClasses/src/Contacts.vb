@@ -23,8 +23,8 @@ Partial Public Class Contacts
         Try
             ' A user without modify rights gets a message and Nothing. A subscriber database
             ' gets its own message, because remote copies cannot change the schema.
-            If Gallanex.Common.Data.ACTData.CanUserModifyDatabase(HostFramework) Then
-                Dim frmEntityFields As New Gallanex.Common.ClassesActiveTrackerForms.frmSubEntityFieldsGallanex(HostFramework, Nothing, FieldDescriptor, DefaultFieldDataType, 0, DefaultFieldName)
+            If ACTData.CanUserModifyDatabase(HostFramework) Then
+                Dim frmEntityFields As New frmSubEntityFieldsGallanex(HostFramework, Nothing, FieldDescriptor, DefaultFieldDataType, DefaultFieldName, ACTTableName.TBL_CONTACT)
                 If frmEntityFields.ShowDialog() <> DialogResult.OK Then
                     Return Nothing
                 Else

@@ -12,7 +12,6 @@ Imports Microsoft.VisualBasic
 
 Imports Act.Framework
 Imports Act.Shared.Collections
-Imports Act.Framework.IFilterCriteria
 Imports Act.Framework.MutableEntities
 Imports Act.Framework.CustomEntities
 Imports Act.Framework.Database

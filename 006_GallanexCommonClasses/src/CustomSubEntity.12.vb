@@ -91,7 +91,7 @@ Partial Public Class CustomSubEntity
                             Else
                               sData = "none"
                             End If
-                            If Activities.lws_External_zalnono Then
+                            If Activities.lws_External_ripedev Then
                             End If
                           Else
                             sData = "n/a"

@@ -5,7 +5,6 @@ Imports System.Data.SqlClient
 Imports Act.Framework
 Imports Act.Framework.CustomEntities
 Imports Act.Framework.MutableEntities
-Imports Act.Framework.MutableEntities.MutableEntityCollection(Of CustomSubEntityGallanex)
 
 Imports Act.Shared.Collections
 

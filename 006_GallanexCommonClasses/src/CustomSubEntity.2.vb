@@ -273,9 +273,9 @@ Partial Public Class CustomSubEntity
             Dim workgroupPath As String = HostFrameWork.SupplementalFileManager.Workgroup.Path.ToString
             Dim databaseName As String = HostFrameWork.CurrentDatabase
 
-            Dim Preferences_View As Preferences_View = New Preferences_View(ToolkitPreferencePath, workgroupPath, databaseName, (EntityManager).ManagedEntity.Name, Preferences.SharedPreferences)
+            Dim Preferences_View As Preferences_View = New Preferences_View(ToolkitPreferencePath, workgroupPath, databaseName, (EntityManager).ManagedEntity.Name, Preferences.SharedPreferences, String.Empty)
 
-            Dim FileNaming As New Gallanex.Common.Views.frmNewFileName(Preferences_View, Preferences_View.PreferenceFolderShared, extension)
+            Dim FileNaming As New Gallanex.Common.Views.frmNewFileName(Preferences_View, Preferences_View.PreferenceFolderShared)
             FileNaming.ShowDialog(HostApplication)
             ' A cancelled dialog or an empty file name leaves the method returning Nothing.
             ' And does not short-circuit, so GetFileName is read even on cancel.

@@ -424,16 +424,16 @@ Partial Public Class CustomSubEntity
                             ' Only TRUE, in any case, gives a True default. Any other value,
                             ' including the 0 passed for the fixed Completed field, gives False.
                             If oDefaultValue.ToString.ToUpper = "TRUE" Then
-                                FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New DefaultValueAttribute(True)
+                                FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(True)
                             Else
-                                FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New DefaultValueAttribute(False)
+                                FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(False)
                             End If
                         Else
                             ' An empty default leaves the type's own default in place; the fixed
                             ' Character fields pass an empty string on purpose.
                             If Not oDefaultValue Is Nothing Then
                                 If oDefaultValue.ToString <> String.Empty Then
-                                    FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New DefaultValueAttribute(oDefaultValue.ToString)
+                                    FieldDescriptor.Attributes(FieldProperty.DefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(oDefaultValue.ToString)
                                 End If
                             End If
                         End If

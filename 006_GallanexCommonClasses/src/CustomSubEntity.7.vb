@@ -231,7 +231,7 @@ Partial Public Class CustomSubEntity
                     ' Build New Contacts List if setup in the Prefences
                     Dim contactfinder As Act.Shared.Collections.SortCriteria() = New Act.Shared.Collections.SortCriteria(0) {}
                     ' The master's contacts are read in ascending last-name order.
-                    contactfinder(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.LASTNAME", True), ComponentModel.ListSortDirection.Ascending)
+                    contactfinder(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.LASTNAME", True), System.ComponentModel.ListSortDirection.Ascending)
 
                     ' Contact
                     Dim cContactListDuplicate As Act.Framework.Contacts.ContactList = MasterSubEntityItem.GetContacts(contactfinder)

@@ -26,7 +26,7 @@ Partial Public Class CustomSubEntity
         Try
             Dim icount As Integer = 1
             If ShowDuplicatePattern = True Then
-                Dim DuplicateForm As New frmDuplicateOpportunity(HostApplication, HostFramework, entitymanager, PreferencesEntity)
+                Dim DuplicateForm As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
                 If DuplicateForm.ShowDialog <> Windows.Forms.DialogResult.OK Then
                     Return Nothing
                 End If
@@ -48,7 +48,7 @@ Partial Public Class CustomSubEntity
                 If ShowDuplicatePattern = True Then
                     Dim sortbyCriteria(0) As SortCriteria
                     ' Contacts copied from the master keep last-name ascending order.
-                    sortbyCriteria(0) = New SortCriteria(HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.LASTNAME", True), ComponentModel.ListSortDirection.Ascending)
+                    sortbyCriteria(0) = New SortCriteria(HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.LASTNAME", True), System.ComponentModel.ListSortDirection.Ascending)
                     Dim contactList As Act.Framework.Contacts.ContactList = MasterSubEntityItem.GetContacts(sortbyCriteria)
                     Dim companyList As Act.Framework.Companies.CompanyList = MasterSubEntityItem.GetCompanies()
                     Dim groupList As Act.Framework.Groups.GroupList = MasterSubEntityItem.GetGroups()

@@ -337,7 +337,7 @@ Partial Public Class CustomSubEntity
             ' The extended picker returns here, so the code below runs only when
             ' UseExtendedPickerFrom is False.
             If UseExtendedPickerFrom Then
-                oExtendedPicker = New Views.frmEntityPicker(HostApplication, HostFramework, Framework.ACTTableName.TBL_CONTACT, sEntityName, Nothing, True, HostApplicationType.Act, False, ApplicationMode)
+                oExtendedPicker = New Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, sEntityName, Nothing, True, HostApplicationType.Act, False, ApplicationMode)
                 oExtendedPicker.SelectedContactList = cCustomSubEntityGallanex.GetContacts()
 
                 If oExtendedPicker.ShowDialog(HostApplication) = System.Windows.Forms.DialogResult.OK Then
@@ -353,8 +353,8 @@ Partial Public Class CustomSubEntity
             cContactFirstNameDesc = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
             ' Sorts the full contact list by last name, then first name, both ascending.
             Dim criterias() As SortCriteria = _
-                {New SortCriteria(cContactLastNameDesc, ComponentModel.ListSortDirection.Ascending), _
-                 New SortCriteria(cContactFirstNameDesc, ComponentModel.ListSortDirection.Ascending)}
+                {New SortCriteria(cContactLastNameDesc, System.ComponentModel.ListSortDirection.Ascending), _
+                 New SortCriteria(cContactFirstNameDesc, System.ComponentModel.ListSortDirection.Ascending)}
 
             Dim oformPicker As Act.UI.Contacts.ContactPickerDialog = Nothing
             If OpenPickerCompanyContacts Then

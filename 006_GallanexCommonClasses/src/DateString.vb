@@ -46,7 +46,7 @@ Public Class DateString
         Remainder = CDec(TotalMonths / 12)
 
         'get +/- years
-        TotalYears = Convert.ToInt32(Math.Floor(Remainder))
+        TotalYears = Convert.ToInt32(System.Math.Floor(Remainder))
 
         'adjust for matching months
         If StartYearMonth = EndYearMonth Then

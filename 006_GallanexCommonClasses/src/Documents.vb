@@ -96,11 +96,11 @@ Public Class Documents
     Public Shared Sub AddColumnsForDefaultLayout(ByVal HostFramework As ActFramework, ByVal GridEx As Janus.Windows.GridEX.GridEX, ByVal lVisible As Boolean)
         Try
 
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentDisplayName", "AttachmentDisplayName", "Name", lVisible)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileSizeDisplay", "AttachmentFileSizeDisplay", "Size", lVisible)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileType", "AttachmentFileType", "File Type", lVisible)
-            GridExColumnCreate(GridEx, FieldDataType.DateTime, "DOCUMENT", "EditDate", "EditDate", "Date Modified", lVisible)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileName", "AttachmentFileName", "Path", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentDisplayName", "AttachmentDisplayName", "Name", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileSizeDisplay", "AttachmentFileSizeDisplay", "Size", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileType", "AttachmentFileType", "File Type", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.DateTime, "DOCUMENT", "EditDate", "EditDate", "Date Modified", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileName", "AttachmentFileName", "Path", lVisible)
             ' The Path column becomes a button only when lVisible is true and a column with
             ' this key exists. Otherwise the step is skipped without error.
             If (GridEx.RootTable.Columns("AttachmentFileName") IsNot Nothing And lVisible) Then
@@ -132,23 +132,23 @@ Public Class Documents
 
             ' From here on every column is created with False, so these stay hidden even when
             ' lVisible is true.
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AssociationSummary", "AssociationSummary", "Associations", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileExtension", "AttachmentFileExtension", "Ext", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactList", "ContactList", "Contacts", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "CompanyList", "CompanyList", "Companies", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "GroupList", "GroupList", "Groups", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "OpportunityList", "OpportunityList", "Opportunities", False)
-            GridExColumnCreate(GridEx, FieldDataType.DateTime, "DOCUMENT", "CreateDate", "CreateDate", "Created", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "EditUserName", "EditUserName", "Edited By", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ManageUserName", "ManageUserName", "Manage User", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AssociationSummary", "AssociationSummary", "Associations", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileExtension", "AttachmentFileExtension", "Ext", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactList", "ContactList", "Contacts", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "CompanyList", "CompanyList", "Companies", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "GroupList", "GroupList", "Groups", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "OpportunityList", "OpportunityList", "Opportunities", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.DateTime, "DOCUMENT", "CreateDate", "CreateDate", "Created", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "EditUserName", "EditUserName", "Edited By", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ManageUserName", "ManageUserName", "Manage User", False)
 
             ' For these contact and creator columns the caption is the same as the field name.
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactCompany", "ContactCompany", "ContactCompany", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactEmail", "ContactEmail", "ContactEmail", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactPhone", "ContactPhone", "ContactPhone", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactPhoneExt", "ContactPhoneExt", "ContactPhoneExt", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactSummary", "ContactSummary", "ContactSummary", False)
-            GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "CreateUserName", "CreateUserName", "CreateUserName", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactCompany", "ContactCompany", "ContactCompany", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactEmail", "ContactEmail", "ContactEmail", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactPhone", "ContactPhone", "ContactPhone", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactPhoneExt", "ContactPhoneExt", "ContactPhoneExt", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "ContactSummary", "ContactSummary", "ContactSummary", False)
+            GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "CreateUserName", "CreateUserName", "CreateUserName", False)
 
         Catch
             ' Rethrows the same exception with its original stack trace.

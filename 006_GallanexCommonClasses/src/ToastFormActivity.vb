@@ -299,7 +299,7 @@ Public Class ToastFormActivity
         Dim dy = targetLocation.Y - Top
 
         ' Snap once both axes are within one step, so the last move never overshoots the target.
-        If Math.Abs(dx) <= SlideStep AndAlso Math.Abs(dy) <= SlideStep Then
+        If System.Math.Abs(dx) <= SlideStep AndAlso System.Math.Abs(dy) <= SlideStep Then
             Location = targetLocation
             slideTimer.Stop()
             Return
@@ -307,8 +307,8 @@ Public Class ToastFormActivity
 
         ' Each axis moves at most SlideStep per tick, and an axis that is already in place does
         ' not move.
-        Dim nx = Left + Math.Sign(dx) * Math.Min(Math.Abs(dx), SlideStep)
-        Dim ny = Top + Math.Sign(dy) * Math.Min(Math.Abs(dy), SlideStep)
+        Dim nx = Left + System.Math.Sign(dx) * System.Math.Min(System.Math.Abs(dx), SlideStep)
+        Dim ny = Top + System.Math.Sign(dy) * System.Math.Min(System.Math.Abs(dy), SlideStep)
         Location = New Point(nx, ny)
     End Sub
 

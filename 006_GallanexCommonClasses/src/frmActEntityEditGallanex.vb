@@ -316,7 +316,7 @@ Partial Public Class frmActEntityEditGallanex
             End Select
             ' For example, a contact's path is the shared preference folder, then Contact_New\,
             ' then the file name stored as the current details layout for Contact_New.
-            Dim sFileNameAndPath As String = PreferencesNetwork.PreferenceFolderShared & sEntityName & "\" & PreferencesNetwork.CurrentDetailsLayoutFileName(sEntityName)
+            Dim sFileNameAndPath As String = PreferencesNetwork.PreferenceFolderShared & sEntityName & "\" & PreferencesNetwork.CurrentDetailsLayoutFileName(sEntityName, "ListView")
             Dim sTemplates As String = System.Windows.Forms.Application.StartupPath & "\\Plugins\Gallanex Computing\ActEntityTemplates\" & sEntityName & ".dly"
 
             'Copy template from templates folder to entity folder.
@@ -860,7 +860,7 @@ Partial Public Class frmActEntityEditGallanex
     ''' </summary>
     Function IsOnScreen(ByVal form As Form) As Boolean
         ' Determine if the form is on any screen.
-        For Each Screen In Screen.AllScreens
+        For Each Screen As System.Windows.Forms.Screen In System.Windows.Forms.Screen.AllScreens
             ' Get the form rectangle.
             Dim formRectangle As New Rectangle _
                (form.Left, form.Top, _
@@ -1690,9 +1690,10 @@ Partial Public Class frmActEntityEditGallanex
                 usrPanelNavBar.ACTShowNewButton = False
                 usrPanelNavBar.ACTShowCancelButton = False
                 usrPanelNavBar.ACTShowPrintButton = False 'Direct Print Method not used 
-                usrPanelNavBar.ACTShowActivityButton = False
-                usrPanelNavBar.ACTShowNoteButton = False
-                usrPanelNavBar.ACTShowHistoryButton = False
+                ' The built bar (usrPanelNavBarV2) has no activity, note or history buttons to hide.
+                'usrPanelNavBar.ACTShowActivityButton = False
+                'usrPanelNavBar.ACTShowNoteButton = False
+                'usrPanelNavBar.ACTShowHistoryButton = False
                 usrPanelNavBar.ACTShowOpenParentButton = False
                 usrPanelNavBar.ACTShowLayoutDropDown = False
 
@@ -2179,11 +2180,11 @@ Partial Public Class frmActEntityEditGallanex
     Private Sub usrPanelNavBar_LayoutDropDownChanged(ByVal LayoutFileName As String) Handles usrPanelNavBar.LayoutDropDownChanged
 
         LayoutChanged(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityName & "\" & LayoutFileName)
-        PreferencesNetwork.CurrentDetailsLayoutFileName(EntityName) = LayoutFileName
+        PreferencesNetwork.CurrentDetailsLayoutFileName(EntityName, "ListView") = LayoutFileName
     End Sub
     Private Sub usrLayoutDropdown_LayoutDropDownChanged(ByVal LayoutFileName As String) Handles usrLayoutDropdown.LayoutDropDownChanged
         LayoutChanged(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityName & "\" & LayoutFileName)
-        PreferencesNetwork.CurrentDetailsLayoutFileName(EntityName) = LayoutFileName
+        PreferencesNetwork.CurrentDetailsLayoutFileName(EntityName, "ListView") = LayoutFileName
     End Sub
     ''' <summary>
     ''' Rebuilds the form from scratch: it unbinds, disposes and removes every control, reloads the

@@ -221,7 +221,7 @@ Public Class frmActivityChange
       TotalTimeSpan = Me.activity.EndTime - Me.activity.StartTime
       ' Rounds the length up to whole minutes, so a 90.5 minute activity shows "91 Min". Setting
       ' Text fires cboDurationValue_TextChanged, which stores the rounded value.
-      cboDurationValue.Text = Math.Ceiling(TotalTimeSpan.TotalMinutes).ToString + " Min"
+      cboDurationValue.Text = System.Math.Ceiling(TotalTimeSpan.TotalMinutes).ToString + " Min"
 
       ' This runs after the TextChanged handler, so DurationTimeSpan starts as the exact activity
       ' length rather than the rounded one.

@@ -100,8 +100,8 @@ Public Class frmChangeContacts
         Try
             ' Show List of Contacts
 
-            Dim LastDescriptor As Contacts.ContactFieldDescriptor
-            Dim FirstDescriptor As Contacts.ContactFieldDescriptor
+            Dim LastDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
+            Dim FirstDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
             LastDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.LASTNAME", True)
             FirstDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
 
@@ -111,7 +111,7 @@ Public Class frmChangeContacts
                      New Act.Shared.Collections.SortCriteria(FirstDescriptor, ListSortDirection.Ascending)
                     }
 
-            Dim NewPicker As New Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sorts), ContactList)
+            Dim NewPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sorts), ContactList)
             NewPicker.SelectedContactRequired = True
 
             ' On Cancel the previous list is kept; the text is refreshed either way.
@@ -132,8 +132,8 @@ Public Class frmChangeContacts
         Try
 
             ' Show List of Contacts
-            Dim LastDescriptor As Contacts.ContactFieldDescriptor
-            Dim FirstDescriptor As Contacts.ContactFieldDescriptor
+            Dim LastDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
+            Dim FirstDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
             LastDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.LASTNAME", True)
             FirstDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
 
@@ -142,7 +142,7 @@ Public Class frmChangeContacts
              New Act.Shared.Collections.SortCriteria(FirstDescriptor, ListSortDirection.Ascending)
             }
             ' Offers every contact, with the current add list preselected.
-            Dim NewPicker As New Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sorts), ContactListAdd)
+            Dim NewPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sorts), ContactListAdd)
             NewPicker.SelectedContactRequired = True
 
             If NewPicker.ShowDialog = DialogResult.OK Then
@@ -168,7 +168,7 @@ Public Class frmChangeContacts
 
         Try
             If cContactList IsNot Nothing Then
-                Dim con As Contacts.Contact
+                Dim con As Act.Framework.Contacts.Contact
                 For Each con In cContactList
                     ' Example: two contacts give "Doe, Jane [Example Ltd]; Roe, Sam".
                     If strName <> String.Empty Then

@@ -1,6 +1,9 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.Utilities.Computer
+Imports Gallanex.Common.Utilities.Strings
+Imports Gallanex.Common.Utilities.GallanexEnumorators
 Imports Gallanex.Common.Views
 Partial Public Class frmEditProducts
     Inherits Gallanex.Common.Classes.CustomControls.FormDataEntryGallanex
@@ -494,7 +497,7 @@ Partial Public Class frmEditProducts
             ' The list is rebuilt only when missing or disposed, so repeated calls reuse the same
             ' control. The Name set below is what FindControl looks for.
             If oControl Is Nothing OrElse oControl.IsDisposed Then
-                UsrProductListOpportunityDetails = New usrOpportunityProducts(HostApplication, HostFramework, Preferences_Entity, GallanexEnumorators.HostApplicationType.FormLayoutCustom, GallanexEnumorators.ApplicationMode.InternalEntitySelectGallanex)
+                UsrProductListOpportunityDetails = New usrOpportunityProducts(HostApplication, HostFramework, Preferences_Entity, GallanexEnumorators.HostApplicationType.FormLayoutCustom)
                 UsrProductListOpportunityDetails.Name = "UsrProductListOpportunityDetails"
                 UsrProductListOpportunityDetails.Dock = DockStyle.Fill
                 UsrProductListOpportunityDetails.RefreshProductList()

@@ -289,7 +289,7 @@ Partial Public Class frmEditProducts
                     End If
                 End If
 
-                Me(Me.EntityBindingSource.Current) = False
+                Me.isDirty(Me.EntityBindingSource.Current) = False
 
                 Return True
             Else

@@ -31,13 +31,14 @@ Partial Public Class frmEditProducts
     Inherits CustomControls.FormDataEntryGallanex
 
 
-    Public Property HostApplication As Object
-    Public Property HostFramework As Act.Framework.ActFramework
-    Private Property NeedToRefreshList As Boolean ' Just something to indicate that we need to refresh the parent list.
+    ' These members repeat those of frmEditProducts.2.vb (which holds them with their backing fields); left out:
+    'Public Property HostApplication As Object
+    'Public Property HostFramework As Act.Framework.ActFramework
+    'Private Property NeedToRefreshList As Boolean ' Just something to indicate that we need to refresh the parent list.
 
-    Public Property EntityName As String
-    Friend Property EntityManagerOpportunityProduct As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct)
-    Private WithEvents EntityBindingSource As BindingSource
+    'Public Property EntityName As String
+    'Friend Property EntityManagerOpportunityProduct As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct)
+    'Private WithEvents EntityBindingSource As BindingSource
 
     Private Sub UpdateNavBar()
         Try

@@ -395,7 +395,7 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
             ' Allow Editing is the inverse of IsReadOnly, both here and when saving.
             uichkAllowEditing.Checked = Not FieldDescriptor.IsReadOnly
 
-            Dim dvat As DefaultValueAttribute = CType(FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue), DefaultValueAttribute)
+            Dim dvat As Act.Framework.MutableEntities.DefaultFieldValueAttribute = CType(FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue), Act.Framework.MutableEntities.DefaultFieldValueAttribute)
 
             If dvat IsNot Nothing Then
                 uicboDefautlValue.Text = dvat.DefaultValue
@@ -561,24 +561,24 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
             If FieldDescriptor.Attributes.Contains(FieldProperty.TriggerDefaultValue) Then
                 If FieldDescriptor.FieldDataType = FieldDataType.YesNo Then
                     If cboLogicalDefaultValue.SelectedItem Is Nothing = True Then
-                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(False)
+                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(False)
                     Else
                         ' The item's text is compared, matching the "True" caption set in the
                         ' designer.
                         Dim blnDefaultValue As Boolean = IIf(cboLogicalDefaultValue.SelectedItem.ToString.ToUpper = "TRUE", True, False)
-                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(blnDefaultValue)
+                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(blnDefaultValue)
                     End If
                 ElseIf FieldDescriptor.FieldDataType = FieldDataType.Currency Then
-                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(CDec(uitxtDefautlValueNumeric.Value))
+                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(CDec(uitxtDefautlValueNumeric.Value))
                 ElseIf FieldDescriptor.FieldDataType = FieldDataType.Decimal Then
                     ' The Decimal and Number defaults are stored through CInt, so any fraction in
                     ' the editor is rounded to a whole number.
-                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(CInt(uitxtDefautlValueNumeric.Value))
+                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(CInt(uitxtDefautlValueNumeric.Value))
                 ElseIf FieldDescriptor.FieldDataType = FieldDataType.Number Then
-                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(CInt(uitxtDefautlValueNumeric.Value))
+                    FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(CInt(uitxtDefautlValueNumeric.Value))
                 Else
                     Try
-                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New DefaultValueAttribute(uicboDefautlValue.Text)
+                        FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(uicboDefautlValue.Text)
                     Catch ex As Exception
 
                     End Try

@@ -1849,7 +1849,7 @@ Public Class frmSubEntityItemEditGallanex
                 Dim recipientContactList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
                 Dim recipientEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
 
-                Dim package As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(CType(HostApplication, Act.UI.ActApplication), HostFramework, EntityViewMode, EntityTabMode, Gallanex.Common.Utilities.GallanexEnumorators.ACTMailAttachedType.ToCurrent, "", Nothing, EntityBindingSource.Current, EntityManager, ParentEntityItem, ParentEntityManager, recipientContactList, recipientEntityManager, Nothing, Nothing, CurrentContact, CurrentCompany, CurrentGroup, PreferencesNetwork, Preferences_Entity)
+                Dim package As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(CType(HostApplication, Act.UI.ActApplication), HostFramework, EntityViewMode, EntityTabMode, ACTData.ACTTableName.TBL_CUSTOM, "", Nothing, EntityBindingSource.Current, EntityManager, ParentEntityItem, ParentEntityManager, recipientContactList, recipientEntityManager, Nothing, Nothing, CurrentContact, CurrentCompany, CurrentGroup, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
 
                 package.ShowDialog()
 

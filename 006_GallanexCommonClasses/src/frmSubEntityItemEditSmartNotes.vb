@@ -223,9 +223,9 @@ Public Class frmSubEntityItemEditSmartNotes
             Dim g As Integer
             Dim b As Integer
 
-            r = CInt(Math.Min(255, inColor.R + (255 * inAmount)))
-            g = CInt(Math.Min(255, inColor.G + (255 * inAmount)))
-            b = CInt(Math.Min(255, inColor.B + (255 * inAmount)))
+            r = CInt(System.Math.Min(255, inColor.R + (255 * inAmount)))
+            g = CInt(System.Math.Min(255, inColor.G + (255 * inAmount)))
+            b = CInt(System.Math.Min(255, inColor.B + (255 * inAmount)))
 
             ' Math.Min only caps the top, so these IIf calls clamp the bottom and FromArgb never
             ' gets a negative channel.

@@ -1413,7 +1413,7 @@ Public Class usrSubEntityItemEditGallanex
                                                                              Nothing, Nothing, _
                                                                              c, co, g, _
                                                                              PreferencesNetwork, Preferences_Entity, _
-                                                                             0, 0, 0, Nothing)
+                                                                             0, 0, 0)
             frmPrint.ShowDialog()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")

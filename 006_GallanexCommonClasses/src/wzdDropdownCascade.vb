@@ -484,7 +484,7 @@ Public Class wzdDropdownCascade
             End Select
 
 
-            Dim wzd As New wzdSelectCustomField(HostFramework, Preferences, tn, fType, EntityName, field.Name, True)
+            Dim wzd As New wzdSelectCustomField(HostFramework, Preferences, tn, fType, EntityName)
             If wzd.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 ' For built-in entities, a pick list only produces a warning and the field is

@@ -454,7 +454,7 @@ Public Class wzdPictureBox
             Dim entityDesc As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
             entityDesc = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityManager.ManagedEntity.Name)
             ' The list is refreshed only when a field descriptor comes back.
-            Dim subEntityFieldDesc As Act.Framework.MutableEntities.MutableEntityFieldDescriptor = CustomSubEntity.SubEntityFieldAdd(Me.HostFramework, entityDesc, Me.gFieldDataType, "", TableName)
+            Dim subEntityFieldDesc As Act.Framework.Database.FieldDescriptor = CustomSubEntity.SubEntityFieldAdd(Me.HostFramework, entityDesc, Me.gFieldDataType, "", TableName)
             If subEntityFieldDesc IsNot Nothing Then
                     PopulateFields(True)
             End If

@@ -289,7 +289,7 @@ Public Class wzdSelectClockValues
                 'create a new subentity with that type
                 Dim CustomEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
                 CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityManager.ManagedEntity.Name)
-                Dim CustomSubEntityGallanex As CustomSubEntityGallanex = CustomSubEntity.SubEntityFieldAdd(Me.HostFramework, CustomEntityDescriptor, Act.Framework.Database.FieldDataType.Date, "", Me.TableName)
+                Dim CustomSubEntityGallanex As Act.Framework.Database.FieldDescriptor = CustomSubEntity.SubEntityFieldAdd(Me.HostFramework, CustomEntityDescriptor, Act.Framework.Database.FieldDataType.Date, "", Me.TableName)
                 If Not CustomSubEntityGallanex Is Nothing Then
                     PopulateFields()
                 End If
@@ -297,15 +297,15 @@ Public Class wzdSelectClockValues
 
                 Select Case Me.TableName
                     Case ACTData.ACTTableName.TBL_CONTACT
-                        ACTAPPFunctions.ContactFieldNew(Me.HostFramework)
+                        ACTAPPFunctions.AddField(Me.HostFramework, Act.Framework.RecordType.Contact)
                     Case ACTData.ACTTableName.TBL_ACTIVITY
 
                     Case ACTData.ACTTableName.TBL_OPPORTUNITY
-                        ACTAPPFunctions.OpportunityFieldNew(Me.HostFramework)
+                        ACTAPPFunctions.AddField(Me.HostFramework, Act.Framework.RecordType.Opportunity)
                     Case ACTData.ACTTableName.TBL_COMPANY
-                        ACTAPPFunctions.CompanyFieldNew(Me.HostFramework)
+                        ACTAPPFunctions.AddField(Me.HostFramework, Act.Framework.RecordType.Company)
                     Case ACTData.ACTTableName.TBL_GROUP
-                        ACTAPPFunctions.GroupFieldNew(Me.HostFramework)
+                        ACTAPPFunctions.AddField(Me.HostFramework, Act.Framework.RecordType.Group)
                     Case Else
                         MessageBox.Show("Not supported.", "PopulateFields", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Select

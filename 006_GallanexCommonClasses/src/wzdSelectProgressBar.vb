@@ -35,6 +35,8 @@ Public Class wzdSelectProgressBar
     Private TextBoxType As TextBoxType
     Private TimerIncrements As TimerIncrements
     Private TimerRoundUp As Integer
+    Private RandonTextLength As Integer
+    Private OpenRecordHistory As Boolean = True
     Private parentForm As System.Windows.Forms.Form
 
     Private tabPickList As PickList
@@ -113,6 +115,28 @@ Public Class wzdSelectProgressBar
             chkEmbeddedBitmap.Checked = Value
             chkEmbeddedBitmap.Visible = True
             chkEmbeddedBitmap.Enabled = True
+        End Set
+    End Property
+
+    ''' <summary>The round-up and random-text length the caller passed in, handed back unchanged.</summary>
+    Public ReadOnly Property GetTimerRoundUp As Integer
+        Get
+            Return TimerRoundUp
+        End Get
+    End Property
+
+    Public ReadOnly Property GetRandonTextLength As Integer
+        Get
+            Return RandonTextLength
+        End Get
+    End Property
+
+    Public Property GetOpenRecordHistory As Boolean
+        Get
+            Return OpenRecordHistory
+        End Get
+        Set(Value As Boolean)
+            OpenRecordHistory = Value
         End Set
     End Property
 
@@ -359,6 +383,8 @@ Public Class wzdSelectProgressBar
         Me.isShowLabel = lShowlabel
         Me.TextBoxType = TextBoxType
         Me.TimerIncrements = TimerIncrements
+        Me.TimerRoundUp = TimerRoundUp
+        Me.RandonTextLength = lRandonTextLength
         chkTimerStartOnOpen.Checked = TimerStartOnOpen
         chkHideSeparators.Checked = lHideSeparators
         chkShowAsPercent.Checked = lShowAsPercent
@@ -446,7 +472,7 @@ Public Class wzdSelectProgressBar
                         Case ACTData.ACTTableName.LST_GROUP
                             pickListDescriptor = Groups.GetGroupFieldDescriptorByANY(FieldName, Me.HostFramework)
                         Case ACTData.ACTTableName.LST_OPPORTUNITY
-                            pickListDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(FieldName, Me.HostFramework)
+                            pickListDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(Me.HostFramework, FieldName)
                         Case ACTData.ACTTableName.TBL_CONTACT
                             pickListDescriptor = Contacts.GetContactFieldDescriptorByANY(FieldName, Me.HostFramework)
                         Case ACTData.ACTTableName.TBL_COMPANY
@@ -967,7 +993,7 @@ Public Class wzdSelectProgressBar
 
                 cer = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityManager.ManagedEntity.Name)
 
-                Dim fd As DBFieldDescriptor = CustomSubEntity.SubEntityFieldAdd(HostFramework, cer, Me.gFieldDataType, "", TableName)
+                Dim fd = CustomSubEntity.SubEntityFieldAdd(HostFramework, cer, Me.gFieldDataType, "", TableName)
 
                 If Not fd Is Nothing Then
                     PopulateFields(True)

@@ -153,11 +153,11 @@ Public Class wzdTabControl
             ' cboStyle_SelectedIndexChanged converts SelectedItem with CInt, and the Select
             ' Case below relies on this Add order for its indexes.
             cboStyle.Properties.Items.Clear()
-            cboStyle.Properties.Items.Add(ImpactBorderStyle.Classic)
-            cboStyle.Properties.Items.Add(ImpactBorderStyle.Colorfull)
-            cboStyle.Properties.Items.Add(ImpactBorderStyle.Rounded)
-            cboStyle.Properties.Items.Add(ImpactBorderStyle.Underline)
-            cboStyle.Properties.Items.Add(ImpactBorderStyle.Indicator)
+            cboStyle.Properties.Items.Add(CustomControls.ImpactBorderStyle.Classic)
+            cboStyle.Properties.Items.Add(CustomControls.ImpactBorderStyle.Colorfull)
+            cboStyle.Properties.Items.Add(CustomControls.ImpactBorderStyle.Rounded)
+            cboStyle.Properties.Items.Add(CustomControls.ImpactBorderStyle.Underline)
+            cboStyle.Properties.Items.Add(CustomControls.ImpactBorderStyle.Indicator)
 
             Select Case tc.ImpactBorderStyle
                 Case CustomControls.ImpactBorderStyle.Classic

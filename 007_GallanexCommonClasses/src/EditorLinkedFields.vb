@@ -125,7 +125,7 @@ Public Class EditorLinkedFields
             Select Case cControl.ACTLookupTable.ToUpper
                 Case "CONTACT"
                     Dim objFields2 As Object = Me.HostFramework.Contacts.GetFieldDescriptors
-                    Dim cF As Contacts.ContactFieldDescriptor
+                    Dim cF As Act.Framework.Contacts.ContactFieldDescriptor
                     For Each cF In objFields2
                         If cF.Alias <> Nothing Then
                             vList.Add(New Janus.Windows.GridEX.GridEXValueListItem(cF.Alias, cF.Alias))

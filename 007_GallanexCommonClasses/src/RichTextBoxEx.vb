@@ -294,7 +294,7 @@ Public Class RichTextBoxEx
             cf.szFaceName = New [Char](32) {}
             ' At most 31 characters are copied, so a null always ends the name within the first 32
             ' slots.
-            face.CopyTo(0, cf.szFaceName, 0, Math.Min(31, face.Length))
+            face.CopyTo(0, cf.szFaceName, 0, System.Math.Min(31, face.Length))
 
             Dim wpar As IntPtr = Marshal.AllocCoTaskMem(Marshal.SizeOf(cf))
             Marshal.StructureToPtr(cf, wpar, False)

@@ -196,7 +196,7 @@ Public Property RecurSourceActivityId() As Guid
   ''' </summary>
   Private Sub SetRecurrenceValues()
         Try
-            If Activity.RecurSpec.Period <> Activities.ActivityRecurPeriod.None Then
+            If Activity.RecurSpec.Period <> Act.Framework.Activities.ActivityRecurPeriod.None Then
 
                 Dim dtmEnddate As DateTime = Activity.RecurSpec.EndDate
                 ' When the stored end date falls in 2073, the picker shows today plus three months
@@ -218,8 +218,8 @@ Public Property RecurSourceActivityId() As Guid
                 End If
                 ' DayType None sets nothing here, so the defaults from PopulateCombos stay.
                 Select Case Activity.RecurSpec.Day.DayType
-                    Case Activities.ActivityRecurDayType.None
-                    Case Activities.ActivityRecurDayType.Named
+                    Case Act.Framework.Activities.ActivityRecurDayType.None
+                    Case Act.Framework.Activities.ActivityRecurDayType.Named
                         rdbDayOfMonth.Checked = False
                         rdbMonthNth.Checked = True
                         ' These are set directly because CheckedChanged fires only on a change. If
@@ -261,7 +261,7 @@ Public Property RecurSourceActivityId() As Guid
                         End Select
                     ' A calendar day sets both the monthly "Day n" form and the yearly "Every
                     ' month day" form, so whichever period is selected below shows the stored day.
-                    Case Activities.ActivityRecurDayType.Calendar
+                    Case Act.Framework.Activities.ActivityRecurDayType.Calendar
                         rdbDayOfMonth.Checked = True
                         rdbMonthNth.Checked = False
                         cboMonthlyOccurrence.Enabled = rdbMonthNth.Checked
@@ -274,40 +274,40 @@ Public Property RecurSourceActivityId() As Guid
 
                     ' Typed days fill the monthly and yearly day combos with the matching combined
                     ' mask, and also set the daily radios.
-                    Case Activities.ActivityRecurDayType.Typed
+                    Case Act.Framework.Activities.ActivityRecurDayType.Typed
                         rdbDayOfMonth.Checked = False
                         rdbMonthNth.Checked = True
                         cboMonthlyOccurrence.Enabled = rdbMonthNth.Checked
                         cboMonthlyDayWeek.Enabled = rdbMonthNth.Checked
                         Select Case Activity.RecurSpec.Day.DayAsInt
-                            Case Activities.ActivityRecurTypedDay.Day
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.Day
                                 cboMonthlyDayWeek.SelectedValue = dayOption
 
                                 cboYearlyDayOfWeek.SelectedValue = dayOption
 
 
-                            Case Activities.ActivityRecurTypedDay.WeekDay
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.WeekDay
                                 cboMonthlyDayWeek.SelectedValue = weekDayOption
 
                                 cboYearlyDayOfWeek.SelectedValue = weekDayOption
 
-                            Case Activities.ActivityRecurTypedDay.WeekendDay
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.WeekendDay
                                 cboMonthlyDayWeek.SelectedValue = weekEndDayOption
 
                                 cboYearlyDayOfWeek.SelectedValue = weekEndDayOption
 
                         End Select
                         Select Case Activity.RecurSpec.Day.DayAsInt
-                            Case Activities.ActivityRecurTypedDay.None
-                            Case Activities.ActivityRecurTypedDay.Day
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.None
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.Day
                                 rdbDailyInterval.Checked = True
                                 rdbWeekDay.Checked = False
                                 rdbWeekendDay.Checked = False
-                            Case Activities.ActivityRecurTypedDay.WeekDay
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.WeekDay
                                 rdbDailyInterval.Checked = False
                                 rdbWeekDay.Checked = True
                                 rdbWeekendDay.Checked = False
-                            Case Activities.ActivityRecurTypedDay.WeekendDay
+                            Case Act.Framework.Activities.ActivityRecurTypedDay.WeekendDay
                                 rdbDailyInterval.Checked = False
                                 rdbWeekDay.Checked = False
                                 rdbWeekendDay.Checked = True
@@ -321,7 +321,7 @@ Public Property RecurSourceActivityId() As Guid
                 If Activity.RecurSpec.Month <> 0 Then cboMonthOfYearNth.SelectedValue = Activity.RecurSpec.Month
                 ' Modifier None is skipped because the occurrence combos list only first to last
                 ' and keep their default of first.
-                If Activity.RecurSpec.Modifier <> Activities.ActivityRecurModifier.None Then
+                If Activity.RecurSpec.Modifier <> Act.Framework.Activities.ActivityRecurModifier.None Then
                     cboMonthlyOccurrence.SelectedValue = Activity.RecurSpec.Modifier
                     cboYearlyOccurrence.SelectedValue = Activity.RecurSpec.Modifier
                 End If
@@ -339,19 +339,19 @@ Public Property RecurSourceActivityId() As Guid
                 ' Checking a period radio raises rdb_CheckedChanged, which shows that period's
                 ' group. An unknown period falls back to Once.
                 Select Case Activity.RecurSpec.Period
-                    Case Activities.ActivityRecurPeriod.Daily
+                    Case Act.Framework.Activities.ActivityRecurPeriod.Daily
                         rdbDaily.Checked = True
-                    Case Activities.ActivityRecurPeriod.Weekly
+                    Case Act.Framework.Activities.ActivityRecurPeriod.Weekly
                         rdbWeekly.Checked = True
                         ' Weekday checkboxes are loaded only for weekly patterns, and
                         ' SelectDaysOfWeek changes them only for named day types.
                         SelectDaysOfWeek()
-                    Case Activities.ActivityRecurPeriod.Monthly
+                    Case Act.Framework.Activities.ActivityRecurPeriod.Monthly
                         rdbMonthly.Checked = True
-                    Case Activities.ActivityRecurPeriod.Yearly
+                    Case Act.Framework.Activities.ActivityRecurPeriod.Yearly
                         rdbYearly.Checked = True
 
-                    Case Activities.ActivityRecurPeriod.None
+                    Case Act.Framework.Activities.ActivityRecurPeriod.None
                         rdbOnce.Checked = True
                     Case Else
                         rdbOnce.Checked = True
@@ -382,7 +382,7 @@ Public Property RecurSourceActivityId() As Guid
   ''' This sets each weekday checkbox from the activity's day bits, only for named day types.
   ''' </summary>
   Private Sub SelectDaysOfWeek()
-        If Activity.RecurSpec.DayType = Activities.ActivityRecurDayType.Named Then
+        If Activity.RecurSpec.DayType = Act.Framework.Activities.ActivityRecurDayType.Named Then
             ' The bits read here are 1 = Sunday, 2 = Monday, through 64 = Saturday.
             ' UpdateActivityRecurSpec builds the weekly day value from Janus ScheduleDayOfWeek
             ' flags, so a weekly pattern round-trips only while those flags match these bits.
@@ -525,13 +525,13 @@ Public Property RecurSourceActivityId() As Guid
             ' DateTimeFormat.DayNames starts at Sunday (index 0), so the list runs Monday to
             ' Sunday by adding index 0 last. The day names follow the current culture, while the
             ' combo values stay the SDK's named-day values.
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(1), Activities.ActivityRecurNamedDay.Monday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(2), Activities.ActivityRecurNamedDay.Tuesday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(3), Activities.ActivityRecurNamedDay.Wednesday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(4), Activities.ActivityRecurNamedDay.Thursday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(5), Activities.ActivityRecurNamedDay.Friday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(6), Activities.ActivityRecurNamedDay.Saturday)
-            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(0), Activities.ActivityRecurNamedDay.Sunday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(1), Act.Framework.Activities.ActivityRecurNamedDay.Monday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(2), Act.Framework.Activities.ActivityRecurNamedDay.Tuesday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(3), Act.Framework.Activities.ActivityRecurNamedDay.Wednesday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(4), Act.Framework.Activities.ActivityRecurNamedDay.Thursday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(5), Act.Framework.Activities.ActivityRecurNamedDay.Friday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(6), Act.Framework.Activities.ActivityRecurNamedDay.Saturday)
+            cboMonthlyDayWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(0), Act.Framework.Activities.ActivityRecurNamedDay.Sunday)
 
             ' The combined entries follow the seven named days, and "Day" is the default
             ' selection.
@@ -542,13 +542,13 @@ Public Property RecurSourceActivityId() As Guid
             cboYearlyDayOfWeek.DisplayMember = "Text"
             cboYearlyDayOfWeek.ValueMember = "Value"
             cboYearlyDayOfWeek.Items.Clear()
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(1), Activities.ActivityRecurNamedDay.Monday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(2), Activities.ActivityRecurNamedDay.Tuesday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(3), Activities.ActivityRecurNamedDay.Wednesday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(4), Activities.ActivityRecurNamedDay.Thursday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(5), Activities.ActivityRecurNamedDay.Friday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(6), Activities.ActivityRecurNamedDay.Saturday)
-            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(0), Activities.ActivityRecurNamedDay.Sunday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(1), Act.Framework.Activities.ActivityRecurNamedDay.Monday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(2), Act.Framework.Activities.ActivityRecurNamedDay.Tuesday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(3), Act.Framework.Activities.ActivityRecurNamedDay.Wednesday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(4), Act.Framework.Activities.ActivityRecurNamedDay.Thursday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(5), Act.Framework.Activities.ActivityRecurNamedDay.Friday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(6), Act.Framework.Activities.ActivityRecurNamedDay.Saturday)
+            cboYearlyDayOfWeek.Items.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.DayNames(0), Act.Framework.Activities.ActivityRecurNamedDay.Sunday)
             cboYearlyDayOfWeek.Items.Add("Day", dayOption)
             cboYearlyDayOfWeek.Items.Add("Weekday", weekDayOption)
             cboYearlyDayOfWeek.Items.Add("Weekend day", weekEndDayOption)
@@ -558,22 +558,22 @@ Public Property RecurSourceActivityId() As Guid
             cboMonthlyOccurrence.ValueMember = "Value"
 
             cboMonthlyOccurrence.Items.Clear()
-            cboMonthlyOccurrence.Items.Add(Activities.ActivityRecurModifier.first)
-            cboMonthlyOccurrence.Items.Add(Activities.ActivityRecurModifier.second)
-            cboMonthlyOccurrence.Items.Add(Activities.ActivityRecurModifier.third)
-            cboMonthlyOccurrence.Items.Add(Activities.ActivityRecurModifier.fourth)
-            cboMonthlyOccurrence.Items.Add(Activities.ActivityRecurModifier.last)
-            cboMonthlyOccurrence.SelectedValue = Activities.ActivityRecurModifier.first
+            cboMonthlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.first)
+            cboMonthlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.second)
+            cboMonthlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.third)
+            cboMonthlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.fourth)
+            cboMonthlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.last)
+            cboMonthlyOccurrence.SelectedValue = Act.Framework.Activities.ActivityRecurModifier.first
 
             cboYearlyOccurrence.DisplayMember = "Text"
             cboYearlyOccurrence.ValueMember = "Value"
             cboYearlyOccurrence.Items.Clear()
-            cboYearlyOccurrence.Items.Add(Activities.ActivityRecurModifier.first)
-            cboYearlyOccurrence.Items.Add(Activities.ActivityRecurModifier.second)
-            cboYearlyOccurrence.Items.Add(Activities.ActivityRecurModifier.third)
-            cboYearlyOccurrence.Items.Add(Activities.ActivityRecurModifier.fourth)
-            cboYearlyOccurrence.Items.Add(Activities.ActivityRecurModifier.last)
-            cboYearlyOccurrence.SelectedValue = Activities.ActivityRecurModifier.first
+            cboYearlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.first)
+            cboYearlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.second)
+            cboYearlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.third)
+            cboYearlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.fourth)
+            cboYearlyOccurrence.Items.Add(Act.Framework.Activities.ActivityRecurModifier.last)
+            cboYearlyOccurrence.SelectedValue = Act.Framework.Activities.ActivityRecurModifier.first
 
             cboMonthOfYear.DisplayMember = "Text"
             cboMonthOfYear.ValueMember = "Value"
@@ -638,35 +638,35 @@ Public Property RecurSourceActivityId() As Guid
     ''' </summary>
     Public Function UpdateActivityRecurSpec() As Boolean
         Try
-            Dim recurSpecValues As New Activities.ActivityRecurSpec
+            Dim recurSpecValues As New Act.Framework.Activities.ActivityRecurSpec
 
             Dim iDay As Integer
 
             ' Once clears every field. The end date keeps the activity's current value.
             If rdbOnce.Checked Then
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.None
-                recurSpecValues.DayType = Activities.ActivityRecurDayType.None
-                recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.None)
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.None
+                recurSpecValues.DayType = Act.Framework.Activities.ActivityRecurDayType.None
+                recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.None)
                 recurSpecValues.EndDate = Activity.RecurSpec.EndDate
                 recurSpecValues.Frequency = 0
                 recurSpecValues.IsEndless = True
-                recurSpecValues.Modifier = Activities.ActivityRecurModifier.None
+                recurSpecValues.Modifier = Act.Framework.Activities.ActivityRecurModifier.None
                 recurSpecValues.Month = 0
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.None
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.None
             ElseIf rdbDaily.Checked Then
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.Daily
-                recurSpecValues.DayType = Activities.ActivityRecurDayType.Typed
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.Daily
+                recurSpecValues.DayType = Act.Framework.Activities.ActivityRecurDayType.Typed
                 If rdbDailyInterval.Checked Then
                     recurSpecValues.Frequency = Convert.ToInt32(numDailyInterval.Value)
-                    recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.Day)
+                    recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.Day)
                 ElseIf rdbWeekDay.Checked Then
                     ' The weekday and weekend-day forms always save a frequency of 1, so the day
                     ' interval box only applies to the "Every n days" form.
                     recurSpecValues.Frequency = 1
-                    recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekDay)
+                    recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekDay)
                 ElseIf rdbWeekendDay.Checked Then
                     recurSpecValues.Frequency = 1
-                    recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekendDay)
+                    recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekendDay)
 
                 End If
                 If rdbNoEndDate.Checked Then
@@ -678,16 +678,16 @@ Public Property RecurSourceActivityId() As Guid
                     recurSpecValues.EndDate = jccRecurrenceEndDate.Value
                     recurSpecValues.IsEndless = False
                 End If
-                recurSpecValues.Modifier = Activities.ActivityRecurModifier.None
+                recurSpecValues.Modifier = Act.Framework.Activities.ActivityRecurModifier.None
                 recurSpecValues.Month = 0
             ElseIf rdbWeekly.Checked Then
 
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.Weekly
-                recurSpecValues.DayType = Activities.ActivityRecurDayType.Typed
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.Weekly
+                recurSpecValues.DayType = Act.Framework.Activities.ActivityRecurDayType.Typed
                 recurSpecValues.Frequency = Convert.ToInt32(numWeeklyInterval.Value)
                 ' Each checked day adds its Janus flag, so an unchecked box adds 0.
                 ' chDOW_CheckedChanged keeps the sum above zero.
-                recurSpecValues.Day = New Activities.ActivityRecurDay(CInt( _
+                recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(CInt( _
                 IIf(chkMonday.Checked, Janus.Windows.Schedule.ScheduleDayOfWeek.Monday, 0) + _
                 IIf(chkTuesday.Checked, Janus.Windows.Schedule.ScheduleDayOfWeek.Tuesday, 0) + _
                 IIf(chkWednesday.Checked, Janus.Windows.Schedule.ScheduleDayOfWeek.Wednesday, 0) + _
@@ -703,11 +703,11 @@ Public Property RecurSourceActivityId() As Guid
                     recurSpecValues.EndDate = jccRecurrenceEndDate.Value
                     recurSpecValues.IsEndless = False
                 End If
-                recurSpecValues.Modifier = Activities.ActivityRecurModifier.None
+                recurSpecValues.Modifier = Act.Framework.Activities.ActivityRecurModifier.None
                 recurSpecValues.Month = 0
             ElseIf rdbMonthly.Checked Then
 
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.Monthly
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.Monthly
 
                 If rdbDayOfMonth.Checked Then
                     ' The monthly and yearly branches read numDailyInterval. The sync handlers
@@ -719,8 +719,8 @@ Public Property RecurSourceActivityId() As Guid
                     ' DirectCast throws when nothing is selected. The Catch then logs the error
                     ' and the method returns False.
                     iDay = DirectCast(cboDayOfMonth.SelectedValue, Integer)
-                    recurSpecValues.Day = New Activities.ActivityRecurDay(iDay)
-                    recurSpecValues.Modifier = Activities.ActivityRecurModifier.None
+                    recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(iDay)
+                    recurSpecValues.Modifier = Act.Framework.Activities.ActivityRecurModifier.None
                 ElseIf rdbMonthNth.Checked Then
                     ' The "The nth day of month" form always saves a frequency of 1, whatever the
                     ' interval box shows.
@@ -729,20 +729,20 @@ Public Property RecurSourceActivityId() As Guid
                     ' none of the cases leaves Day at whatever the new ActivityRecurSpec starts
                     ' with.
                     Select Case cboMonthlyDayWeek.SelectedValue
-                        Case Activities.ActivityRecurNamedDay.Sunday, _
-                        Activities.ActivityRecurNamedDay.Monday, _
-                        Activities.ActivityRecurNamedDay.Tuesday, _
-                        Activities.ActivityRecurNamedDay.Wednesday, _
-                        Activities.ActivityRecurNamedDay.Thursday, _
-                        Activities.ActivityRecurNamedDay.Friday, _
-                        Activities.ActivityRecurNamedDay.Saturday
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(CInt(cboMonthlyDayWeek.SelectedValue), False)
+                        Case Act.Framework.Activities.ActivityRecurNamedDay.Sunday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Monday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Tuesday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Wednesday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Thursday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Friday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Saturday
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(CInt(cboMonthlyDayWeek.SelectedValue), False)
                         Case weekDayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekDay)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekDay)
                         Case dayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.Day)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.Day)
                         Case weekEndDayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekendDay)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekendDay)
                     End Select
                     recurSpecValues.Modifier = cboMonthlyOccurrence.SelectedValue
                 End If
@@ -757,7 +757,7 @@ Public Property RecurSourceActivityId() As Guid
                 recurSpecValues.Month = 0
             ElseIf rdbYearly.Checked Then
 
-                recurSpecValues.Period = Activities.ActivityRecurPeriod.Yearly
+                recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.Yearly
 
                 ' The "Every month day" form takes its frequency from the synced interval boxes,
                 ' and the "The nth" form below uses the yearly box directly.
@@ -765,8 +765,8 @@ Public Property RecurSourceActivityId() As Guid
                     recurSpecValues.Frequency = Convert.ToInt32(numDailyInterval.Value)
                     iDay = 1
                     iDay = DirectCast(cboYearlyDayOfMonth.SelectedValue, Integer)
-                    recurSpecValues.Day = New Activities.ActivityRecurDay(iDay)
-                    recurSpecValues.Modifier = Activities.ActivityRecurModifier.None
+                    recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(iDay)
+                    recurSpecValues.Modifier = Act.Framework.Activities.ActivityRecurModifier.None
 
                     ' Month comes from the combo's value of 1 to 12, which matches the month
                     ' numbers assigned in PopulateCombos.
@@ -775,20 +775,20 @@ Public Property RecurSourceActivityId() As Guid
 
                     recurSpecValues.Frequency = Convert.ToInt32(numYearlyInterval.Value)
                     Select Case cboYearlyDayOfWeek.SelectedValue
-                        Case Activities.ActivityRecurNamedDay.Sunday, _
-                        Activities.ActivityRecurNamedDay.Monday, _
-                        Activities.ActivityRecurNamedDay.Tuesday, _
-                        Activities.ActivityRecurNamedDay.Wednesday, _
-                        Activities.ActivityRecurNamedDay.Thursday, _
-                        Activities.ActivityRecurNamedDay.Friday, _
-                        Activities.ActivityRecurNamedDay.Saturday
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(CInt(cboYearlyDayOfWeek.SelectedValue), False)
+                        Case Act.Framework.Activities.ActivityRecurNamedDay.Sunday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Monday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Tuesday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Wednesday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Thursday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Friday, _
+                        Act.Framework.Activities.ActivityRecurNamedDay.Saturday
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(CInt(cboYearlyDayOfWeek.SelectedValue), False)
                         Case weekDayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekDay)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekDay)
                         Case dayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.Day)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.Day)
                         Case weekEndDayOption
-                            recurSpecValues.Day = New Activities.ActivityRecurDay(Activities.ActivityRecurTypedDay.WeekendDay)
+                            recurSpecValues.Day = New Act.Framework.Activities.ActivityRecurDay(Act.Framework.Activities.ActivityRecurTypedDay.WeekendDay)
                     End Select
                     ' Month and Modifier come straight from combo values. Option Strict is off, so
                     ' they convert implicitly.
@@ -814,17 +814,17 @@ Public Property RecurSourceActivityId() As Guid
                 ' Both halves are always evaluated because And doesn't short-circuit. The dialog
                 ' opens only when the pre-edit pattern recurred and Activity.RecurSpec.Period is
                 ' None at this point.
-                If Not Activity.PreEditRecurSpec.Period = Activities.ActivityRecurPeriod.None And Activity.RecurSpec.Period = Activities.ActivityRecurPeriod.None Then
-                    Activity.RecurChangeOption = Activities.RecurringChangeOption.OnlyThisOne
+                If Not Activity.PreEditRecurSpec.Period = Act.Framework.Activities.ActivityRecurPeriod.None And Activity.RecurSpec.Period = Act.Framework.Activities.ActivityRecurPeriod.None Then
+                    Activity.RecurChangeOption = Act.Framework.Activities.RecurringChangeOption.OnlyThisOne
                     Dim frmRecurChangeOp As New frmRecurringActivityEdit
                     If frmRecurChangeOp.ShowDialog() = DialogResult.Cancel Then
                         Return False
                     Else
                         ' Apply-to-all maps to NotSet, and every other choice maps to OnlyThisOne.
                         If frmRecurChangeOp.isApplyToAll Then
-                            Activity.RecurChangeOption = Activities.RecurringChangeOption.NotSet
+                            Activity.RecurChangeOption = Act.Framework.Activities.RecurringChangeOption.NotSet
                         Else
-                            Activity.RecurChangeOption = Activities.RecurringChangeOption.OnlyThisOne
+                            Activity.RecurChangeOption = Act.Framework.Activities.RecurringChangeOption.OnlyThisOne
                         End If
                     End If
                 End If
@@ -833,12 +833,12 @@ Public Property RecurSourceActivityId() As Guid
             ' The No end date radio has the final say over IsEndless for every period, including
             ' Once. This overrides the True set in the Once branch.
             recurSpecValues.IsEndless = rdbNoEndDate.Checked
-            If Not recurSpecValues.Period = Activities.ActivityRecurPeriod.None Then
+            If Not recurSpecValues.Period = Act.Framework.Activities.ActivityRecurPeriod.None Then
                 If Activity.UniversalOccurenceDateChanged Then
 
                 End If
             End If
-            Activity.RecurChangeOption = Activities.RecurringChangeOption.NotSet
+            Activity.RecurChangeOption = Act.Framework.Activities.RecurringChangeOption.NotSet
 
             ' The fields are copied one by one into the activity's existing RecurSpec object, so
             ' any reference the activity holds to that object keeps seeing the edits. Nothing is

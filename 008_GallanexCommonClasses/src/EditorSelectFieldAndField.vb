@@ -59,10 +59,10 @@ Public Class EditorSelectFieldAndField
 #Region "Populate on load"
     Sub PopulateContactFields()
         Try
-            Dim fieldthavne As Contacts.ContactFieldDescriptor = Nothing
+            Dim fieldthavne As Act.Framework.Contacts.ContactFieldDescriptor = Nothing
             ' Items cannot be added while a data source is bound.
             lstFieldsContact.DataSource = Nothing
-            For Each _Field As Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors
+            For Each _Field As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors
                 lstFieldsContact.Items.Add(_Field)
                 If _Field.Name = "TBL_CONTACT.FULLNAME" Then fieldthavne = _Field
             Next

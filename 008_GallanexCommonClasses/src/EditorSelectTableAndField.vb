@@ -385,7 +385,7 @@ Public Class EditorSelectTableAndField
 
             ' Adds descriptor objects themselves. GetFieldName later reads Alias and DisplayName
             ' from the selected one. If no field has the selected type, the list stays empty.
-            For Each ofield As Activities.ActivityFieldDescriptor In HostFramework.Activities.GetFieldDescriptors
+            For Each ofield As Act.Framework.Activities.ActivityFieldDescriptor In HostFramework.Activities.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If
@@ -411,7 +411,7 @@ Public Class EditorSelectTableAndField
         Try
             lstFields.DataSource = Nothing
 
-            For Each ofield As Companies.CompanyFieldDescriptor In HostFramework.Companies.GetFieldDescriptors
+            For Each ofield As Act.Framework.Companies.CompanyFieldDescriptor In HostFramework.Companies.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If
@@ -436,7 +436,7 @@ Public Class EditorSelectTableAndField
 
             lstFields.DataSource = Nothing
 
-            For Each ofield As Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors
+            For Each ofield As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If
@@ -522,7 +522,7 @@ Public Class EditorSelectTableAndField
         Try
             lstFields.DataSource = Nothing
 
-            For Each ofield As Groups.GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors
+            For Each ofield As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If
@@ -544,7 +544,7 @@ Public Class EditorSelectTableAndField
         Try
             lstFields.DataSource = Nothing
 
-            For Each ofield As Histories.HistoryFieldDescriptor In HostFramework.Histories.GetFieldDescriptors
+            For Each ofield As Act.Framework.Histories.HistoryFieldDescriptor In HostFramework.Histories.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If
@@ -566,7 +566,7 @@ Public Class EditorSelectTableAndField
         Try
             lstFields.DataSource = Nothing
 
-            For Each ofield As Notes.NoteFieldDescriptor In HostFramework.Notes.GetFieldDescriptors
+            For Each ofield As Act.Framework.Notes.NoteFieldDescriptor In HostFramework.Notes.GetFieldDescriptors
                 If ofield.ACTFieldType = cboFieldTypes.SelectedItem Then
                     lstFields.Items.Add(ofield)
                 End If

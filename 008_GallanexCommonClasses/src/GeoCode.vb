@@ -6,7 +6,7 @@ Imports Act.Framework.Contacts
 ''' Loads postcode files bundled with the plugin and copies a matching postcode's coordinates and
 ''' UTC offset onto a contact.
 ''' </summary>
-Public Class GeoCode
+Partial Public Class GeoCode
 
     ''' <summary>
     ''' The file name is relative to the plugin's GeoCodes folder. A missing file gives an empty

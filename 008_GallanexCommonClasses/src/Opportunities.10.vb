@@ -289,7 +289,7 @@ Partial Public Class Opportunities
         ' these fields are always added for lookups
         Dim lGridCol As GridEXColumn
         Try
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Contact", "Contact", "Contact", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Contact", "Contact", "Contact", lVisible)
             lGridCol = CType(GridEx.RootTable.Columns("OPPORTUNITY Contact"), GridEXColumn)
             ' Each setting is applied only if a column with that key exists. When it does not, the
             ' step is skipped without an error.
@@ -298,10 +298,10 @@ Partial Public Class Opportunities
                 lGridCol.ColumnType = ColumnType.Link
             End If
             '
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Company", "Company", "Company", lVisible)
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Record Manager", "Record Manager", "Record Manager", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Company", "Company", "Company", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Record Manager", "Record Manager", "Record Manager", lVisible)
 
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Opportunity_Name", "Opportunity Name", "Name", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Opportunity_Name", "Opportunity Name", "Name", lVisible)
             ' The link and context-menu button are set only when a column keyed OPPORTUNITY Name
             ' is found.
             lGridCol = CType(GridEx.RootTable.Columns("OPPORTUNITY Name"), GridEXColumn)
@@ -311,8 +311,8 @@ Partial Public Class Opportunities
                 lGridCol.ColumnType = ColumnType.Link
             End If
 
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Stage", "Stage", "Stage", lVisible)
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY StatusNum", "StatusNum", "Status", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Stage", "Stage", "Stage", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY StatusNum", "StatusNum", "Status", lVisible)
             '
             lGridCol = CType(GridEx.RootTable.Columns("OPPORTUNITY StatusNum"), GridEXColumn)
             If Not lGridCol Is Nothing Then
@@ -333,8 +333,8 @@ Partial Public Class Opportunities
             End If
             '
             ' these fields are virtual fields, if visible too it kills performance
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Total", "Total", "Total", lVisible)
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Weighted_Total", "Weighted_Total", "Weighted", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Total", "Total", "Total", lVisible)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITY Weighted_Total", "Weighted_Total", "Weighted", lVisible)
             '
         Catch ex As Exception
             '   throw exception back, since we assume we will always add these columns
@@ -354,9 +354,9 @@ Partial Public Class Opportunities
         Try
             ' The OPPORTUNITYID column is created before the descriptor columns and is always
             ' hidden, whatever lVisible says.
-            Call GridEx.GridExColumnCreate(FieldDataType.text, "OPPORTUNITY", "OPPORTUNITYID", "OPPORTUNITYID", "OPPORTUNITYID", False)
+            Call GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.text, "OPPORTUNITY", "OPPORTUNITYID", "OPPORTUNITYID", "OPPORTUNITYID", False)
             For Each lField As MutableEntities.MutableEntityFieldDescriptor In CType(HostFramework.Opportunities, MutableEntities.MutableEntityManager).GetFieldDescriptors()
-                Call GridEx.GridExColumnCreate(lField.ACTFieldType, "OPPORTUNITY", lField.ColumnName, lField.Alias, lField.DisplayName, lVisible, lUpdateCaption)
+                Call GridExFunctions.GridExColumnCreate(GridEx, lField.ACTFieldType, "OPPORTUNITY", lField.ColumnName, lField.Alias, lField.DisplayName, lVisible, lUpdateCaption)
             Next
 
             '

@@ -256,7 +256,7 @@ Partial Public Class Opportunities
             ocFrm = New frmSelectGroupCompany(HostFramework, "Groups")
             ' The dialog opens with the opportunity's current groups already selected.
             ocFrm.SelectedGroups = GetOpportunityGroups(HostApplication, HostFramework, cOpportunity, False)
-            ocFrm.SelectedEntityType = frmSelectGroupCompany.EntityType.Group
+            ocFrm.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
             ' Cancel returns Nothing, while OK returns the full selection, so callers can tell
             ' "no change" apart from an empty selection.
             If ocFrm.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -277,7 +277,7 @@ Partial Public Class Opportunities
             ocFrm = New frmSelectGroupCompany(HostFramework, "Companies")
             ' The dialog opens with the opportunity's current companies already selected.
             ocFrm.SelectedCompanies = GetOpportunityCompanies(HostApplication, HostFramework, cOpportunity, False)
-            ocFrm.SelectedEntityType = frmSelectGroupCompany.EntityType.Company
+            ocFrm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
             If ocFrm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Return ocFrm.SelectedCompanies
             Else

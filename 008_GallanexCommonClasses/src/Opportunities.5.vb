@@ -41,9 +41,9 @@ Partial Public Class Opportunities
                                 ' Alias wins over DisplayName. For example, prefix "Opp_" and
                                 ' alias "Stage" target column "Opp_Stage".
                                 If cField.Alias IsNot Nothing Then
-                                    cRow(TablePrefix & cField.Alias) = Gallanex.Common.Utilities.RTF.ConvertRTFtoTXT(cField.GetValue(cOpportunity), RTFBox)
+                                    cRow(TablePrefix & cField.Alias) = RTF.ConvertRTFtoTXT(cField.GetValue(cOpportunity), RTFBox)
                                 Else
-                                    cRow(TablePrefix & cField.DisplayName) = Gallanex.Common.Utilities.RTF.ConvertRTFtoTXT(cField.GetValue(cOpportunity), RTFBox)
+                                    cRow(TablePrefix & cField.DisplayName) = RTF.ConvertRTFtoTXT(cField.GetValue(cOpportunity), RTFBox)
                                 End If
                             Case Act.Framework.Database.FieldDataType.Image
                                 If cField.Alias IsNot Nothing Then

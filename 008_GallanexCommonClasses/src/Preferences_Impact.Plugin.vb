@@ -12,7 +12,8 @@ Imports Gallanex.Common.Utilities.GallanexEnumorators
 Imports Act.Shared.Collections
 
 ' The members of Preferences_Impact that the plug-in Gallanex.UI.Impact (and usrViewGeneric) call and that only
-' 007's copy holds: the constructor without a database name, the custom-view file names, the math functions
+' 007's copy holds, those a caller uses (each member of the class is built once: 006's copy has none of them):
+' the constructor without a database name, the custom-view file name, the math functions
 ' file of the shared folder, and the sub-entities (custom views) data set. Copied from 007's Preferences_Impact.vb;
 ' the built class is 006's copy, whose string overload of GetMathFunctionsDataSet takes an entity name, so the one
 ' without arguments reads the shared MathFunctions.xml through 006's FileInfo overload.
@@ -22,12 +23,6 @@ Partial Public Class Preferences_Impact
         Get
 
             Return CurrentDatabaseFolder & "\CustomViews.xml"
-        End Get
-    End Property
-
-    Public ReadOnly Property CustomViewFileNameShared() As String
-        Get
-            Return PreferenceFolderShared & "\CustomViews.xml"
         End Get
     End Property
 
@@ -434,41 +429,6 @@ Partial Public Class Preferences_Impact
     End Sub
 
     ''' <summary>
-    ''' Works like GetSubEntitiesDataSet, but for the file under PreferenceFolderShared.
-    ''' </summary>
-    Public Function GetSubEntitiesDataSetShared(ByVal HostFramework As ActFramework) As DataSet
-        Try
-            Dim dsCustomViews As New DataSet
-            If File.Exists(CustomViewFileNameShared) = False Then
-                dsCustomViews = CreateSubEntitiesDataset(CustomViewFileNameShared)
-                SyncSubEntitiesDataSet(HostFramework, dsCustomViews)
-            Else
-                dsCustomViews.ReadXml(CustomViewFileNameShared, XmlReadMode.Auto)
-                SyncSubEntitiesDataSet(HostFramework, dsCustomViews)
-            End If
-
-            If dsCustomViews.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                dsCustomViews.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
-                dsCustomViews.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
-                dsCustomViews.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
-                dsCustomViews.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
-            End If
-            Return dsCustomViews
-        Catch ex As Exception
-            Return CreateSubEntitiesDataset(CustomViewFileName)
-        End Try
-    End Function
-
-    ' SAVE only when change, and only when Define Layout is Save, remove_handel, remove_ui, PLUS copy w/rename
-    Public Sub SaveSubEntitiesDataSetShared(ByVal dataset As DataSet)
-        Try
-            dataset.WriteXml(CustomViewFileNameShared, XmlWriteMode.WriteSchema)
-        Catch ex As Exception
-            LogError.Write(ex, "SaveSubEntitiesDataSetShared")
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' Writes an empty CustomViews table with this column set, overwriting FileNameandPath. If
     ''' the write fails, the in-memory dataset is still returned.
     ''' </summary>
@@ -694,5 +654,15 @@ Partial Public Class Preferences_Impact
             LogError.Write(ex, "SyncSubEntitiesDataSet")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The views' one-argument form (007's and 008's copies): the entity's file of available users in
+    ''' the database folder, e.g. "Contact.AvailUsers.xml", as 006's form gives for EntityTabMode.All.
+    ''' </summary>
+    Public ReadOnly Property AvailUsersFileName(ByVal sEntityName As String) As String
+        Get
+            Return CurrentDatabaseFolder & sEntityName & ".AvailUsers.xml"
+        End Get
+    End Property
 
 End Class

@@ -477,7 +477,7 @@ Public Class frmEntityDefine
 
     Private Sub FieldNew()
         Try
-            Dim fieldDescriptor As CustomEntities.CustomEntityFieldDescriptor = CustomSubEntity.SubEntityFieldAdd(HostFramework, EntityDescriptor)
+            Dim fieldDescriptor As Act.Framework.Database.FieldDescriptor = CustomSubEntity.SubEntityFieldAdd(HostFramework, EntityDescriptor)
             If fieldDescriptor IsNot Nothing Then
                 dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
                 RefreshGUI()

@@ -17,6 +17,7 @@ Imports Act.Framework.MutableEntities
 Imports Gallanex.Common.Classes.ACTAPPFunctions
 Imports Gallanex.Common.Classes.CustomControls
 Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.Utilities.Computer
 Imports System.Diagnostics
 
 ''' <summary>
@@ -149,7 +150,7 @@ Public Class frmSubEntityItemEditGallanexProducts
         Return _EntityDescriptor
     End Function
 
-    Public Function GetEntityItem() As CustomSubEntityGallanex
+    Public Function GetEntityItem() As OpportunityProduct
         Return EntityBindingSource.Current
     End Function
 
@@ -412,7 +413,7 @@ Public Class frmSubEntityItemEditGallanexProducts
                 ' The last two arguments differ from OpenDesigner's call, which passes False for
                 ' both. The object is not kept, and whether a file now exists is tested right
                 ' after.
-                Dim oDesigner As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, FindForm(), Me.EntityName, HostFramework, CustomSubEntityGallanex.GetCustomEntityDescriptor(HostFramework, Me.EntityName), True, True)
+                Dim oDesigner As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, FindForm(), Me.EntityName, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, Me.EntityName), True, True)
             End If
 
             If System.IO.File.Exists(CurrentLayoutFileName) Then
@@ -572,7 +573,7 @@ Public Class frmSubEntityItemEditGallanexProducts
             Me.EntityBindingSource = cBindingSource
             Me.EntityManagerOpportunityProduct = cEntityManager
             Me.Opportunity = Opportunity
-            Me.EntityDescriptor = Gallanex.Common.Classes.CustomSubEntityGallanex.GetCustomEntityDescriptor(HostFramework, Me.EntityName)
+            Me.EntityDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, Me.EntityName)
             Me.EntityGridEx = cEntityGridEx
 
             Me.ParentEntityManager = cParentEntityManager
@@ -1648,7 +1649,7 @@ Public Class frmSubEntityItemEditGallanexProducts
         Try
             If SaveChanges() Then
                 NavBarRemove()
-                Dim di As New Gallanex.UI.Designer.DesignerShell(Me.CurrentLayoutFileName, Me, Me.EntityName, HostFramework, CustomSubEntityGallanex.GetCustomEntityDescriptor(HostFramework, EntityName), False, False)
+                Dim di As New Gallanex.UI.Designer.DesignerShell(Me.CurrentLayoutFileName, Me, Me.EntityName, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName), False, False)
 
                 Try
                     di.ShowDialog(CType(HostApplication, Form))

@@ -28,7 +28,6 @@ Imports Gallanex.Common.Utilities
 Partial Public Class frmDashboardDesigner
     Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
 
-    Public Property DataSource As System.Data.DataTable
 
 #Region "Shared Methods"
     Private Function GetFilterCondition(ByVal FilterCondition As Janus.Data.IJanusCondition) As String

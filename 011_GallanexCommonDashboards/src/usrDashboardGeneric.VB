@@ -607,7 +607,7 @@ Public Class usrDashboardGeneric
 #End Region
 
 #Region "Gridex layouts"
-    Private Sub GridExLoadLayouts(ByVal GridexLayoutName As String, ByVal mGridEx As GridEX)
+    Private Sub GridExLoadLayouts(ByVal GridexLayoutName As String, ByVal mGridEx As Janus.Windows.GridEX.GridEX)
         Dim sGridExFile As FileStream = New FileStream(GridexLayoutName, FileMode.Open, FileAccess.Read, FileShare.Read)
         Try
             mGridEx.LoadLayoutFile(sGridExFile)
@@ -630,7 +630,7 @@ Public Class usrDashboardGeneric
         End Try
     End Sub
 
-    Private Sub GridExSaveLayouts(ByVal LayoutName As String, ByVal mGridEx As GridEX)
+    Private Sub GridExSaveLayouts(ByVal LayoutName As String, ByVal mGridEx As Janus.Windows.GridEX.GridEX)
         Dim aFilterCondition As GridEXFilterCondition
 
         Try

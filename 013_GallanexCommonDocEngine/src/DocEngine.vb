@@ -2,6 +2,7 @@ Imports System
 Imports System.Reflection
 Imports System.Security.Permissions
 Imports System.Diagnostics
+Imports Pw = Gallanex.AI.Pw
 ''' <summary>
 ''' These fields are Shared, so one set of template DataSets and one FirstTime flag serve the whole
 ''' application domain.

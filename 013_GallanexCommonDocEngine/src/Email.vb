@@ -305,7 +305,7 @@ Public Class Email
 
             ' Attachment paths are split on commas with the double quote passed as the quote
             ' character; entries that do not name an existing file are skipped silently.
-            For Each line As MySection In SplitDelimitedLine(EMAILAttachment, ",", Chr(34))
+            For Each line As MySection In Global.Gallanex.Common.Utilities.Strings.SplitDelimitedLine(EMAILAttachment, ",", Chr(34))
                 If IO.File.Exists(line.Section) Then
                     newMail.Attachments.Add(line.Section)
                 End If
@@ -790,7 +790,7 @@ Public Class Email
 
             ' Attachment paths are split on commas with the double quote as the quote
             ' character; missing files are skipped without error.
-            For Each line As MySection In SplitDelimitedLine(sAttachments, ",", Chr(34))
+            For Each line As MySection In Global.Gallanex.Common.Utilities.Strings.SplitDelimitedLine(sAttachments, ",", Chr(34))
                 If IO.File.Exists(line.Section) Then
                     newMail.Attachments.Add(line.Section)
                 End If
@@ -894,7 +894,7 @@ Public Class Email
             End If
 
             newMail.HTMLBody = sEmailBody
-            For Each line As MySection In SplitDelimitedLine(sAttachments, ",", Chr(34))
+            For Each line As MySection In Global.Gallanex.Common.Utilities.Strings.SplitDelimitedLine(sAttachments, ",", Chr(34))
                 If IO.File.Exists(line.Section) Then
                     newMail.Attachments.Add(line.Section)
                 End If

@@ -372,7 +372,7 @@ Partial Public Class MergeDocuments
     ''' Merge Template to Document and open on screen!
     ''' </summary>
     Public Function MergeTemplateWORD(ByVal oWord As Object, ByVal TemplatePath As String, ByVal SaveAsFilePath As String, ByVal SaveAsFileName As String, ByVal SaveAsFileExt As String, AutoExpandWordTable As Boolean, ByVal PreferencesPrint As PreferencesDataSet, ByVal lMergeFields As Boolean) As String
-        Return MergeTemplateWORD(Nothing, TemplatePath, SaveAsFilePath, SaveAsFileName, SaveAsFileExt, False, PreferencesPrint, lMergeFields, True, True)
+        Return MergeTemplateWORD(oWord, TemplatePath, SaveAsFilePath, SaveAsFileName, SaveAsFileExt, AutoExpandWordTable, PreferencesPrint, lMergeFields, True, True)
     End Function
 
 End Class

@@ -109,10 +109,10 @@ Partial Public Class MergeDocuments
                     ' "[ACTFIELD]CUST_PROJECTS.BUDGET" gives "BUDGET".
                     Dim MyFieldName As String = FieldName.Replace("[ACTFIELD]", "").Substring(FieldName.Replace("[ACTFIELD]", "").IndexOf(".") + 1)
                     If FieldName.Contains(ParentEntityName) Then
-                        MyFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(MyFieldName, EntityManager)
+                        MyFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString(MyFieldName, EntityManager)
                         EntityToMerge = Entity
                     Else
-                        MyFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(MyFieldName, EntityParentManager)
+                        MyFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString(MyFieldName, EntityParentManager)
                         EntityToMerge = EntityParent
                     End If
                     If Not MyFieldDescriptor Is Nothing Then

@@ -1,4 +1,5 @@
 Imports Gallanex.Common.Classes
+Imports ACTViews = Act.Framework.Database
 
 
 Imports DP = DevExpress.Pdf

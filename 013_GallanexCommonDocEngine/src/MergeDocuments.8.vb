@@ -60,8 +60,8 @@ Partial Public Class MergeDocuments
             If SortField IsNot Nothing Then
                 Dim SortCriteria(0) As Act.Shared.Collections.SortCriteria
                 ' Sorting is always ascending on the one preferred field.
-                Dim sortCriterion As New Act.Shared.Collections.SortCriteria(SortField, ComponentModel.ListSortDirection.Ascending)
-                SortCriteria = {New Act.Shared.Collections.SortCriteria(SortField, ComponentModel.ListSortDirection.Ascending)}
+                Dim sortCriterion As New Act.Shared.Collections.SortCriteria(SortField, System.ComponentModel.ListSortDirection.Ascending)
+                SortCriteria = {New Act.Shared.Collections.SortCriteria(SortField, System.ComponentModel.ListSortDirection.Ascending)}
 
                 olis = CurrentOpportunity.GetProducts(SortCriteria)
                 ' On host applications whose entry assembly version is below 12, the list

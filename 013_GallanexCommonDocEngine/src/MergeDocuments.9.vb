@@ -89,7 +89,7 @@ Partial Public Class MergeDocuments
 			ChildPropertyFieldDesc = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString("Print Order", EntityListChildManager)
 			If ChildPropertyFieldDesc Is Nothing Then ChildPropertyFieldDesc = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString("Edit Date", EntityListChildManager)
 			
-			oSortCriteria = New SortCriteria() {New SortCriteria(ChildPropertyFieldDesc, ComponentModel.ListSortDirection.Ascending)}
+			oSortCriteria = New SortCriteria() {New SortCriteria(ChildPropertyFieldDesc, System.ComponentModel.ListSortDirection.Ascending)}
 
 			' Other table names do not assign EntityListChild here, so it keeps whatever value it
 			' already held.

@@ -205,7 +205,7 @@ Partial Public Class MergeDocuments
             With Me
                 If _Activity Is Nothing And Not Me.CurrentContact Is Nothing Then
                     'Attempt to get activity
-                    Dim AList As Act.Framework.Activities.ActivityList = .HostFramework.Activities.GetActivitiesForContact(Me.CurrentContact, Activities.FirstInstanceRestriction.IncomplateActivitiesOnly)
+                    Dim AList As Act.Framework.Activities.ActivityList = .HostFramework.Activities.GetActivitiesForContact(Me.CurrentContact, Act.Framework.Activities.FirstInstanceRestriction.IncomplateActivitiesOnly)
                     Select Case AList.Count
                         Case 0
                             Throw New SystemException("Could not merge: No activity attached.")
@@ -763,7 +763,7 @@ Partial Public Class MergeDocuments
         Try
 
             attDocument = Me.HostFramework.SupplementalFileManager.CreateAttachment(SupplementalFiles.AttachmentMate.Contact, sDocumentName, sDisplayName, False)
-            Me.HostFramework.Histories.CreateHistory(cContact, Guid.Empty, New Histories.HistoryType(Histories.SystemHistoryType.All),
+            Me.HostFramework.Histories.CreateHistory(cContact, Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All),
                                                 Nothing, DateTime.Now, DateTime.Now, attDocument.FileName, String.Empty, attDocument)
 
             Return attDocument
@@ -785,7 +785,7 @@ Partial Public Class MergeDocuments
             ' The history call for groups takes a list, so the single group is wrapped. The user's
             ' own contact record ID is passed as the last argument.
             Dim agroup As Act.Framework.Groups.GroupList = Me.HostFramework.Groups.GetGroupAsGroupList(cGroup)
-            Me.HostFramework.Histories.CreateHistory(agroup, Guid.Empty, New Histories.HistoryType(Histories.SystemHistoryType.All),
+            Me.HostFramework.Histories.CreateHistory(agroup, Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All),
                                                 Nothing, DateTime.Now, DateTime.Now, attDocument.FileName, String.Empty, attDocument, Me.HostFramework.Contacts.GetMyRecord.ID)
 
             Return attDocument
@@ -812,7 +812,7 @@ Partial Public Class MergeDocuments
             Dim aCompany As Act.Framework.Companies.CompanyList = HostFramework.Companies.GetCompanyAsCompanyList(cCompany)
             ' The contact and group lists are passed as Nothing, so the history is linked only to
             ' the company.
-            Me.HostFramework.Histories.CreateHistory(Nothing, Nothing, aCompany, Guid.Empty, New Histories.HistoryType(Histories.SystemHistoryType.All),
+            Me.HostFramework.Histories.CreateHistory(Nothing, Nothing, aCompany, Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All),
                                                 Nothing, DateTime.Now, DateTime.Now, attDocument.FileName, "Details", attDocument, Me.HostFramework.Contacts.GetMyRecord.ID, Me.HostFramework.Contacts.GetMyRecord.ID)
 
             Return attDocument
@@ -854,7 +854,7 @@ Partial Public Class MergeDocuments
                 aOpportunities = HostFramework.Opportunities.GetOpportunityAsOpportunityList(cOpportunity)
             End If
 
-            Me.HostFramework.Histories.CreateHistory(aContact, agroup, acompany, aOpportunities, Guid.Empty, New Histories.HistoryType(Histories.SystemHistoryType.All),
+            Me.HostFramework.Histories.CreateHistory(aContact, agroup, acompany, aOpportunities, Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All),
                                                 Nothing, DateTime.Now, DateTime.Now, attDocument.FileName, "Details", attDocument, Me.HostFramework.Contacts.GetMyRecord.ID, Me.HostFramework.Contacts.GetMyRecord.ID)
 
             Return attDocument
@@ -876,7 +876,7 @@ Partial Public Class MergeDocuments
 
             attDocument = Me.HostFramework.SupplementalFileManager.CreateAttachment(SupplementalFiles.AttachmentMate.Contact, DocumentName, DisplayName, False)
             Me.HostFramework.Histories.CreateHistory(ContactList, GroupList, CompanyList, Me.HostFramework.Opportunities.GetOpportunityAsOpportunityList(Opportunity),
-                                                     Guid.Empty, New Histories.HistoryType(Histories.SystemHistoryType.All),
+                                                     Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All),
                                                 Nothing, DateTime.Now, DateTime.Now, attDocument.FileName, "Details", attDocument, Me.HostFramework.Contacts.GetMyRecord.ID, Me.HostFramework.Contacts.GetMyRecord.ID)
 
             Return attDocument

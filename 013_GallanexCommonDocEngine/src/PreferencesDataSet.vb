@@ -261,6 +261,23 @@ Public Class PreferencesDataSet
 
 #End Region
 
+  ''' <summary>
+  ''' The file SaveXMLTemplatesALL writes a kind of templates to, in the DocEngine preferences
+  ''' folder the callers create their PreferencesDataSet on (014's copy has this member, over
+  ''' its shared DocEngine.Preferences).
+  ''' </summary>
+  Public Shared Function GetXMLTemplatesName(ByVal Type As String) As String
+    Dim Folder As String = GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "\Gallanex.Common.DocEngine\"
+    Select Case Type.ToUpper
+      Case "CALENDAR" : Return Folder & "CalendarTemplates.xml"
+      Case "ACTIVITIES" : Return Folder & "ActivityTemplates.xml"
+      Case "EMAILS" : Return Folder & "EmailTemplates.xml"
+      Case "OPPORTUNITIES" : Return Folder & "OpportunityTemplates.xml"
+      Case "CUSTOMVIEWS" : Return Folder & "CustomViewTemplates.xml"
+    End Select
+    Return Nothing
+  End Function
+
   Public Sub SaveXMLTemplatesALL()
     ' AppDataFolder must end with a path separator.
     SaveXMLTemplates(DocEngine.oDSTemplatesCalendar, AppDataFolder & "CalendarTemplates.xml")

@@ -34,8 +34,8 @@ Public Class frmSendEmail
         Me.HostFramework = HostFramework
         ' MultiSimple lets a click toggle each item, so the move buttons and Ctrl+A can act on
         ' several contacts at once.
-        lstCC.SelectionMode = SelectionMode.MultiSimple
-        lstTo.SelectionMode = SelectionMode.MultiSimple
+        lstCC.SelectionMode = System.Windows.Forms.SelectionMode.MultiSimple
+        lstTo.SelectionMode = System.Windows.Forms.SelectionMode.MultiSimple
 
         Try
             For Each ct As Contact In ccContacts

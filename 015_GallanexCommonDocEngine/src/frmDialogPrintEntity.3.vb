@@ -101,6 +101,7 @@ Partial Public Class frmDialogPrintEntity
 
     End Sub
 
+#If False Then ' GetDocumentName repeats the one of 013's frmDialogPrintEntity.3.vb, the part built with this one
     Private Function GetDocumentName() As String
         Try
             ' The key is built from the table name even for custom sub-entities, for example
@@ -279,6 +280,7 @@ Partial Public Class frmDialogPrintEntity
         End Try
 
     End Function
+#End If
 
 
     Private Sub RefreshControls()

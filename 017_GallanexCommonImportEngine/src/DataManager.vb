@@ -82,4 +82,72 @@ Public Class DataManager
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' Runs the given query on a workbook (an .xlsx through the ACE provider): the sheet is named
+    ''' in the query as [Sheet$]; hasHeaders takes the first row as column names. Any failure shows
+    ''' an error box and returns Nothing.
+    ''' </summary>
+    Public Shared Function getDataFromXLSXSQL(ByVal strFilePath As String, ByVal strSheetName As String, ByVal hasHeaders As Boolean, ByVal strSQL As String) As DataTable
+
+        Try
+
+            Dim ConnectionString As String = String.Format( _
+            "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended" & _
+            " Properties=""Excel 12.0 Xml;HDR={1};IMEX=1""", strFilePath, If(hasHeaders, "Yes", "No"))
+
+            Using myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
+                myConn.Open()
+                Dim da As New System.Data.OleDb.OleDbDataAdapter(New System.Data.OleDb.OleDbCommand(strSQL, myConn))
+                Dim dt As New DataTable(strSheetName)
+                da.Fill(dt)
+                Return dt
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return Nothing
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' Reads the first sheet of a workbook (an .xlsx through the ACE provider); hasHeaders takes the
+    ''' first row as column names. Written from its caller (Classes' wzdDropdownCascade): no folder holds
+    ''' it. Any failure shows an error box and returns Nothing.
+    ''' </summary>
+    Public Shared Function getDataFromXLSX(ByVal strFilePath As String, ByVal hasHeaders As Boolean) As DataSet
+
+        Dim strSheetName As String = GetSheetName(strFilePath, 1)
+        If strSheetName Is Nothing Then Return Nothing
+        Dim dt As DataTable = getDataFromXLSXSQL(strFilePath, strSheetName, hasHeaders, String.Format("SELECT * FROM [{0}]", strSheetName.Replace("]", "")))
+        If dt Is Nothing Then Return Nothing
+        Dim ds As New DataSet
+        ds.Tables.Add(dt)
+        Return ds
+
+    End Function
+
+    ''' <summary>
+    ''' The name (as the provider gives it, e.g. "Sheet1$") of the workbook's sheet at that position,
+    ''' counted from 1. Written from its caller (Classes' wzdDropdownCascade): no folder holds it. Nothing
+    ''' when the workbook has no such sheet or cannot be read (an error box says why).
+    ''' </summary>
+    Public Shared Function GetSheetName(ByVal strFilePath As String, ByVal intSheetNumber As Integer) As String
+
+        Try
+            Dim ConnectionString As String = String.Format( _
+            "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended" & _
+            " Properties=""Excel 12.0 Xml;HDR=Yes;IMEX=1""", strFilePath)
+            Using myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
+                myConn.Open()
+                Dim sheets As DataTable = myConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
+                If sheets Is Nothing OrElse intSheetNumber < 1 OrElse intSheetNumber > sheets.Rows.Count Then Return Nothing
+                Return sheets.Rows(intSheetNumber - 1)("TABLE_NAME").ToString
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return Nothing
+        End Try
+
+    End Function
 End Class

@@ -174,7 +174,7 @@ Public Class Data
 
     Public Shared Function ReportDataSetTableCount(ByVal reportDataSet As String) As Integer
         Try
-            Dim Tables() As String = reportDataSet.Split(Global.Gallanex.Common.Classes.TableInfoClass.delimiterTable)
+            Dim Tables() As String = reportDataSet.Split(TableInfoClass.delimiterTable)
             Return Tables.Length
         Catch ex As Exception
             Throw
@@ -184,7 +184,7 @@ Public Class Data
     Public Shared Function ReportDataSetToQuery(ByVal reportDataSet As String, ByVal ReturnValue As String) As String
         Try
             Dim QueryStringOnly As String = String.Empty
-            Dim Tables() As String = reportDataSet.Split(Global.Gallanex.Common.Classes.TableInfoClass.delimiterTable)
+            Dim Tables() As String = reportDataSet.Split(TableInfoClass.delimiterTable)
             Dim QueryString As String = String.Empty
             For i As Integer = 0 To Tables.Length - 1
                 Dim T As New TableInfoClass(Tables(i))
@@ -546,9 +546,9 @@ Public Class Data
             Else
 
                 Try
-                    Dim RDSTables() As String = ReportDataSet.Split(Global.Gallanex.Common.Classes.TableInfoClass.delimiterTable)
+                    Dim RDSTables() As String = ReportDataSet.Split(TableInfoClass.delimiterTable)
                     For i As Integer = 0 To RDSTables.Length - 1
-                        Dim T As New Global.Gallanex.Common.Classes.TableInfoClass(RDSTables(i))
+                        Dim T As New TableInfoClass(RDSTables(i))
                         Try
                             Dim dt As System.Data.DataTable = Global.Gallanex.Common.Reporting.Data.GetDataTableFromTableInfo(T, CurrentConnectionString, SchemaOnly, CurrentDatabase)
                             If dt IsNot Nothing Then
@@ -580,15 +580,15 @@ Public Class Data
                                         'Setting Filter
                                         Try
                                             Select Case T.RelationParentFilter
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.none
+                                                Case TableInfoClass.RelationParentFilterEnum.none
                                                     ' none.
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.includeall
+                                                Case TableInfoClass.RelationParentFilterEnum.includeall
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
                                                     Else
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
                                                     End If
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.onlyunrelated
+                                                Case TableInfoClass.RelationParentFilterEnum.onlyunrelated
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
                                                     Else
@@ -658,9 +658,9 @@ Public Class Data
                 End Try
             Else
                 Try
-                    Dim RDSTables() As String = ReportDataSet.Split(Global.Gallanex.Common.Classes.TableInfoClass.delimiterTable)
+                    Dim RDSTables() As String = ReportDataSet.Split(TableInfoClass.delimiterTable)
                     For i As Integer = 0 To RDSTables.Length - 1
-                        Dim T As New Global.Gallanex.Common.Classes.TableInfoClass(RDSTables(i))
+                        Dim T As New TableInfoClass(RDSTables(i))
                         Try
                             Dim dt As System.Data.DataTable = Global.Gallanex.Common.Reporting.Data.GetDataTableFromTableInfo(T, CurrentConnectionString, SchemaOnly, CurrentDatabase)
                             If dt IsNot Nothing Then
@@ -713,15 +713,15 @@ Public Class Data
                                         'Setting Filter
                                         Try
                                             Select Case T.RelationParentFilter
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.none
+                                                Case TableInfoClass.RelationParentFilterEnum.none
                                                     ' none.
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.includeall
+                                                Case TableInfoClass.RelationParentFilterEnum.includeall
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
                                                     Else
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
                                                     End If
-                                                Case Global.Gallanex.Common.Classes.TableInfoClass.RelationParentFilterEnum.onlyunrelated
+                                                Case TableInfoClass.RelationParentFilterEnum.onlyunrelated
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
                                                         ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
                                                     Else
@@ -842,7 +842,7 @@ Public Class Data
                 Throw New Exception(Tableinfo.TableName & " table does not exist or has no fields.")
 
             ElseIf isParentACTEntity(Tableinfo.TableName) Then
-                For Each col As String In Strings.Split(Tableinfo.Columns, ",")
+                For Each col As String In Microsoft.VisualBasic.Strings.Split(Tableinfo.Columns, ",")
                     col = col.Replace("[", "").Replace("]", "")
                     Dim CurrentDatafieldTable As System.Data.DataTable = Global.Gallanex.Common.Reporting.Data.GetACTDataFieldByFunctionColumn(CurrentConnectionString, Tableinfo.TableName, col, CurrentDatabase)
                     If CurrentDatafieldTable.Rows.Count > 0 Then

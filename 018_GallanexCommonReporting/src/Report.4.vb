@@ -80,7 +80,7 @@ Partial Public Class Report
                         xLabel.OddStyleName = "StyleChildOdd"
                         xLabel.EvenStyleName = "StyleChildEven"
                     End If
-                    xLabel.TextAlignment = TextAlignment.MiddleLeft
+                    xLabel.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                     ' This fixed background is set on the label itself, while the odd/even
                     ' styles above apply only when ApplyOddEvenStyle is true.
                     xLabel.BackColor = Color.LightBlue
@@ -142,7 +142,7 @@ Partial Public Class Report
                         xLabel.OddStyleName = "StyleChildOdd"
                         xLabel.EvenStyleName = "StyleChildEven"
                     End If
-                    xLabel.TextAlignment = TextAlignment.MiddleLeft
+                    xLabel.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                     xLabel.BackColor = Color.LightBlue
                     xLabel.DataBindings.AddRange(New XRBinding() {New XRBinding("Text", Nothing, ChildTableName + "." + ColumnGrouped)})
                     GroupHeader.Controls.Add(xLabel)
@@ -172,7 +172,7 @@ Partial Public Class Report
 
         Select Case Style
             Case ExportOptions.ReportStyle.Basic
-                parentHeader.TextAlignment = TextAlignment.MiddleLeft
+                parentHeader.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                 parentHeader.ForeColor = Color.Black
                 parentHeader.BackColor = Color.White
                 parentHeader.StyleUsing.UseBackColor = True
@@ -230,7 +230,7 @@ Partial Public Class Report
                 parentEven.Font = New Font("Tahoma", 9, FontStyle.Regular, GraphicsUnit.Point, 0)
                 parentEven.Name = "StyleParentEven"
 
-                childHeader.TextAlignment = TextAlignment.MiddleLeft
+                childHeader.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                 childHeader.ForeColor = Color.White
                 childHeader.BackColor = Color.White
                 childHeader.StyleUsing.UseBackColor = True
@@ -284,7 +284,7 @@ Partial Public Class Report
             Case ExportOptions.ReportStyle.Colorfull
                 ' This branch sets no Font on any style, so text keeps the font of the control
                 ' or report, unlike Basic, which sets 9 pt Tahoma everywhere.
-                parentHeader.TextAlignment = TextAlignment.MiddleLeft
+                parentHeader.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                 parentHeader.ForeColor = Color.White
                 parentHeader.BackColor = Color.FromArgb(84, 132, 213)
                 parentHeader.StyleUsing.UseBackColor = True
@@ -334,7 +334,7 @@ Partial Public Class Report
 
                 parentEven.Name = "StyleParentEven"
 
-                childHeader.TextAlignment = TextAlignment.MiddleLeft
+                childHeader.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
                 childHeader.ForeColor = Color.White
                 childHeader.BackColor = Color.FromArgb(244, 155, 24)
                 childHeader.StyleUsing.UseBackColor = True

@@ -9,7 +9,7 @@ Partial Public Class Report
   ''' dialog is closed from elsewhere.
   ''' </summary>
   Public Shared Sub ShowContinuousProgressBar()
-    Dim progressBar As New Gallanex.Common.Utilities.frmProgressBar
+    Dim progressBar As New Global.Gallanex.Common.Utilities.frmProgressBar
     Try
       If Threading.Thread.CurrentThread.ThreadState = Threading.ThreadState.Running Then
         If Threading.Thread.CurrentThread.ThreadState = Threading.ThreadState.Running Then
@@ -80,6 +80,16 @@ Public Class TableInfoClass
     FilterString
     FilterEditor
     AliasName
+  End Enum
+
+  ''' <summary>
+  ''' Which parent rows a child table lets through (RelationParentFilter holds the index of the
+  ''' filter panel's choice): all parents, parents with children, parents without children.
+  ''' </summary>
+  Public Enum RelationParentFilterEnum
+    none = 0
+    includeall = 1
+    onlyunrelated = 2
   End Enum
 
   Public Shared delimiterValue As String = "-"

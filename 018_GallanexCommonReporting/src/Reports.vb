@@ -226,19 +226,19 @@ Partial Public Class Report
                     ' Colours are stored as ARGB integers.
                     frRule.Formatting.BackColor = Color.FromArgb(CInt(drC("FormatStyle_BackColor")))
                     frRule.Formatting.ForeColor = Color.FromArgb(CInt(drC("FormatStyle_ForeColor")))
-                    Dim f As Drawing.Font = Nothing
+                    Dim f As System.Drawing.Font = Nothing
                     ' Only one style is applied, in the order Bold, Italic, Underline,
                     ' Strikeout. A row flagged both bold and italic gets bold only.
                     If CBool(drC("FormatStyle_FontBold")) Then
-                        f = New Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Bold)
+                        f = New System.Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Bold)
                     ElseIf CBool(drC("FormatStyle_FontItalic")) Then
-                        f = New Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Italic)
+                        f = New System.Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Italic)
                     ElseIf CBool(drC("FormatStyle_FontUnderline")) Then
-                        f = New Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Underline)
+                        f = New System.Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Underline)
                     ElseIf CBool(drC("FormatStyle_FontStrikeout")) Then
-                        f = New Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Strikeout)
+                        f = New System.Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")), FontStyle.Strikeout)
                     Else
-                        f = New Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")))
+                        f = New System.Drawing.Font(drC("FormatStyle_Font").ToString, CSng(drC("FormatStyle_FontSize")))
                     End If
                     frRule.Formatting.Font = f
                     ' The rule is named after the row's Key.

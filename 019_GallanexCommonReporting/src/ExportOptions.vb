@@ -199,7 +199,7 @@ Public Class ExportOptions
                 htex.RemoveSecondarySymbols = StartupRow("HTMLRemoveSecondarySymbols")
                 htex.Title = StartupRow("HTMLTitle")
                 ' The page border is always 1 pixel and gray; it is not configurable.
-                htex.PageBorderColor = Drawing.Color.Gray
+                htex.PageBorderColor = System.Drawing.Color.Gray
                 htex.PageBorderWidth = 1
             End If
         Catch ex As Exception
@@ -217,7 +217,7 @@ Public Class ExportOptions
                 mhtex.PageRange = StartupRow("PageRange")
                 mhtex.RemoveSecondarySymbols = StartupRow("HTMLRemoveSecondarySymbols")
                 mhtex.Title = StartupRow("HTMLTitle")
-                mhtex.PageBorderColor = Drawing.Color.Gray
+                mhtex.PageBorderColor = System.Drawing.Color.Gray
                 mhtex.PageBorderWidth = 1
             End If
         Catch ex As Exception

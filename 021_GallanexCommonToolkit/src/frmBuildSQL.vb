@@ -230,7 +230,7 @@ Public Class frmBuildSQL
             Next
 
         Catch ex As System.Exception
-            MessageBox.Show(ex.Message, "uiBtnTest", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            System.Windows.Forms.MessageBox.Show(ex.Message, "uiBtnTest", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
     End Sub

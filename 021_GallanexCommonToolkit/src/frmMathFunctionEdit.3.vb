@@ -202,13 +202,13 @@ Partial Public Class frmMathFunctionEdit
                         ' first-item default from above remains.
                         If Entityname IsNot Nothing Then
                             Dim fieldDescr As CustomEntityFieldDescriptor
-                            Dim entityDescr As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, Entityname)
+                            Dim entityDescr As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, Entityname)
 
                             If entityDescr IsNot Nothing Then
                                 Dim subMgr As CustomSubEntityManager(Of CustomSubEntityGallanex) = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(entityDescr)
 
                                 If subMgr IsNot Nothing Then
-                                    fieldDescr = CustomSubEntity.GetFieldDescriptorByANYString(value, subMgr)
+                                    fieldDescr = Classes.CustomSubEntity.GetFieldDescriptorByANYString(value, subMgr)
                                     If fieldDescr IsNot Nothing Then cboContactFields.SelectedItem = fieldDescr
                                 End If
                             End If
@@ -633,7 +633,7 @@ Partial Public Class frmMathFunctionEdit
                     If Entityname IsNot Nothing Then
 
 
-                        Dim CustomEnt = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Entityname)
+                        Dim CustomEnt = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Entityname)
 
                         ' When the name does not match directly, it is retried after removing
                         ' "CUSTOM " and " LIST". For example, "Custom Orders List" becomes
@@ -642,7 +642,7 @@ Partial Public Class frmMathFunctionEdit
                         If CustomEnt Is Nothing Then
                             Dim sName As String = Entityname.ToUpper.Replace("CUSTOM ", "")
                             sName = sName.ToUpper.Replace(" LIST", "")
-                            CustomEnt = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, sName)
+                            CustomEnt = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, sName)
 
                         End If
 

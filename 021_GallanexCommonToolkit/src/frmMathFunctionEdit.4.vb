@@ -240,7 +240,7 @@ Partial Public Class frmMathFunctionEdit
             node.Nodes.Add("TBL_ACTIVITY:this.Activity.TypeName", "TypeName")
 
             ' Get the available subEntities
-            Dim customEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(Me.HostFramework, "TOOLKITEXTENDED_ACTV")
+            Dim customEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, "TOOLKITEXTENDED_ACTV")
 
             ' When the manager is Nothing, only the built-in activity fields above are listed.
             If customEntityManager IsNot Nothing Then
@@ -329,12 +329,12 @@ Partial Public Class frmMathFunctionEdit
         ' sEntityname is Nothing, the node is left empty.
         node.Nodes.Clear()
         If sEntityname IsNot Nothing Then
-            Dim CustomEntityDescriptorTmp As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, sEntityname)
+            Dim CustomEntityDescriptorTmp As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, sEntityname)
             If CustomEntityDescriptorTmp Is Nothing Then
                 'User typed the name, not the table name
                 Dim name2 As String = sEntityname.ToUpper.Replace("CUSTOM ", "")
                 name2 = name2.ToUpper.Replace(" LIST", "")
-                CustomEntityDescriptorTmp = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, name2)
+                CustomEntityDescriptorTmp = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, name2)
             End If
             If CustomEntityDescriptorTmp IsNot Nothing Then
                 Dim customEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(CustomEntityDescriptorTmp)

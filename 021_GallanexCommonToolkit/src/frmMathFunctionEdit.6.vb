@@ -298,7 +298,7 @@ Partial Public Class frmMathFunctionEdit
             ' With no entity name, or no descriptor or manager for it, the list holds only
             ' "(none)".
             If Not Me.Entityname Is Nothing Then
-                Dim subEntity As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.Entityname)
+                Dim subEntity As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.Entityname)
                 If Not subEntity Is Nothing Then
                     Dim manager As CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex) = Me.HostFramework.CustomEntities.GetSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)(subEntity)
                     If Not manager Is Nothing Then

@@ -30,7 +30,7 @@ Partial Public Class UsrViewTaskList
             End If
 
             Dim oGallanexActivityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = _
-            CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
 
             ' A missing manager means the extended activity table is not in this database.
             ' Whatever the user answers, the merge below still runs.
@@ -111,9 +111,9 @@ Partial Public Class UsrViewTaskList
                     EntityManagerExtended, _
                     EntityManagerRelation)
 
-                    Dim oParentGallanexActivity As CustomSubEntityGallanex = CustomSubEntity.GetParentEntityItem(HostFramework, oGallanexActivity, EntityManagerExtended)
+                    Dim oParentGallanexActivity As CustomSubEntityGallanex = Classes.CustomSubEntity.GetParentEntityItem(HostFramework, oGallanexActivity, EntityManagerExtended)
 
-                    Dim oParentGallanexActivityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetParentEntityManager(HostFramework, oGallanexActivity, EntityManagerExtended)
+                    Dim oParentGallanexActivityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetParentEntityManager(HostFramework, oGallanexActivity, EntityManagerExtended)
 
                     Dim oCustomEntityListActivity As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
 

@@ -114,7 +114,7 @@ Public Class frmAboutActivityOptions
             Me.GridEXActivityTypesCalculations.SetDataBinding(Me.dtTActivityTypesCalculations, "")
 
             Me.dtTActivityTypesCalculations.Rows.Clear()
-            Me.activityCustomEntityManager = CustomSubEntity.GetEntityManager(Me.HostFramework, Me.ActivityCustomEntityDescriptor.Name)
+            Me.activityCustomEntityManager = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, Me.ActivityCustomEntityDescriptor.Name)
 
             For Each fldDecimal As Act.Framework.MutableEntities.MutableEntityFieldDescriptor In Me.activityCustomEntityManager.GetFieldDescriptors
                 ' Only Decimal, Number and Money fields are listed, matching the hint label under

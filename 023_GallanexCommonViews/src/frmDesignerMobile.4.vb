@@ -297,7 +297,7 @@ Partial Public Class frmDesignerMobile
             Me.UiCboDisplayParent.Items.Clear()
             ' Lists custom sub-entities, shown by their "Displayname" property, for choosing a
             ' parent table.
-            Me.UiCboDisplayParent.DataSource = CustomSubEntity.GetCustomSubEntities(HostFramework, False, True)
+            Me.UiCboDisplayParent.DataSource = Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False, True)
             Me.UiCboDisplayParent.DisplayMember = "Displayname"
 
         Catch ex As Exception

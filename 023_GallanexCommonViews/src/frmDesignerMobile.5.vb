@@ -52,7 +52,7 @@ Partial Public Class frmDesignerMobile
             End If
 
             If EntityManager IsNot Nothing Then
-                CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, EntityManager, False, False, rc)
+                Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, EntityManager, False, False, rc)
             End If
 
             'add Contact columns
@@ -92,9 +92,9 @@ Partial Public Class frmDesignerMobile
                     If Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch") = "TRUE" Then
                         ' The custom table name comes from a per-database preference. When no
                         ' entity manager is found for it, no columns are added here.
-                        Dim lEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable"))
+                        Dim lEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable"))
                         If lEntityManager IsNot Nothing Then
-                            CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, lEntityManager, False, False, rc)
+                            Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, lEntityManager, False, False, rc)
                         End If
                     End If
                 Else
@@ -102,9 +102,9 @@ Partial Public Class frmDesignerMobile
                     If UiCboDisplayParent.SelectedIndex <> -1 Then
                         Dim lEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = DirectCast(UiCboDisplayParent.SelectedItem.Value, Act.Framework.CustomEntities.CustomEntityDescriptor)
                         txtParentTableName = lEntityDescriptor.Name
-                        Dim lEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, txtParentTableName)
+                        Dim lEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, txtParentTableName)
                         If lEntityManager IsNot Nothing Then
-                            CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, lEntityManager, False, False, rc)
+                            Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, Me.GridEx, lEntityManager, False, False, rc)
                         End If
                     End If
                 End If
@@ -112,16 +112,16 @@ Partial Public Class frmDesignerMobile
                 'add the new extended fieldSET columns for the activities form
                 If EntityName.ToUpper = "ACTIVITY" Then
                     Dim lEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = _
-                        CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
+                        Classes.CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
                     If lEntityManager IsNot Nothing Then
-                        CustomSubEntity.AddColumnsFromFieldDescriptors( _
+                        Classes.CustomSubEntity.AddColumnsFromFieldDescriptors( _
                             HostFramework, Me.GridEx, lEntityManager, False, False, rc)
                     End If
                 End If
             End If
 
             'decide for each column whether it is offered in the field chooser
-            Dim extendactvEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
+            Dim extendactvEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
             ' The branches below are tested in order and the first matching prefix wins. A column
             ' whose DataMember starts with "CONTACT " therefore follows the contact checkbox even
             ' when EntityName is itself CONTACT, because that branch comes before the

@@ -57,7 +57,7 @@ Public Class usrAboutResources
 
 
             ' Shows the shared folder when preferences are shared, otherwise the local one.
-            If PreferencesResources.SharedPreferences = CBool("TRUE") Then
+            If PreferencesResources.ImpactSharedPreferences = CBool("TRUE") Then
                 txtNetWorkPaths.Text = PreferencesResources.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesResources.PreferenceFolder

@@ -33,7 +33,7 @@ Public Class frmActivityAlarms
     Private ReadOnly Property EntityManagerExtended As Object
         Get
             If _EntityManagerExtended Is Nothing Then
-                _EntityManagerExtended = CustomSubEntity.GetEntityManager(HostFramework, Gallanex.Common.Classes.ACTData.GALLANEX_EXTENDED_ACTIVITY)
+                _EntityManagerExtended = Classes.CustomSubEntity.GetEntityManager(HostFramework, Gallanex.Common.Classes.ACTData.GALLANEX_EXTENDED_ACTIVITY)
             End If
             Return _EntityManagerExtended
         End Get
@@ -43,7 +43,7 @@ Public Class frmActivityAlarms
     Private ReadOnly Property EntityManagerRelation As Object
         Get
             If _EntityManagerRelation Is Nothing Then
-                _EntityManagerRelation = CustomSubEntity.GetEntityManager(HostFramework, Gallanex.Common.Classes.ACTData.GALLANEX_RELATION_ENTITY_NAME)
+                _EntityManagerRelation = Classes.CustomSubEntity.GetEntityManager(HostFramework, Gallanex.Common.Classes.ACTData.GALLANEX_RELATION_ENTITY_NAME)
             End If
             Return _EntityManagerRelation
         End Get
@@ -153,7 +153,7 @@ Public Class frmActivityAlarms
                 Dim EditStyle As Gallanex.Common.Classes.Activities.EditStyle = Classes.Activities.EditStyle.Default
                 ' Holding Ctrl+Alt while editing forces the ACT! form over any other style.
                 If My.Computer.Keyboard.CtrlKeyDown = True And My.Computer.Keyboard.AltKeyDown = True Then
-                    EditStyle = Classes.Activities.EditStyle.ACTForm
+                    EditStyle = Classes.Activities.EditStyle.ACT
                 End If
                 Gallanex.Common.Classes.Activities.EditActivity(Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)
             Else
@@ -161,7 +161,7 @@ Public Class frmActivityAlarms
                 EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(Me.UsrViewCalendar.odsTypesEditForms, Activity.TypeName)
 
                 If My.Computer.Keyboard.CtrlKeyDown = True And My.Computer.Keyboard.AltKeyDown = True Then
-                    EditStyle = Classes.Activities.EditStyle.ACTForm
+                    EditStyle = Classes.Activities.EditStyle.ACT
                 End If
 
                 Gallanex.Common.Classes.Activities.EditActivity(Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)

@@ -633,7 +633,7 @@ Partial Public Class frmColorRulesGeneric
             For Each column In mTable.Columns
                 If column.Visible Then
                     If column.ShowInFieldChooser Then
-                        columns.Add(New Objects.ObjectNamed(column, Sorting.GetColumnFriendlyName(column, "Prefix", ACTData.ACTTableName.SalesOpportunity.ToString)))
+                        columns.Add(New Classes.Objects.ObjectNamed(column, Sorting.GetColumnFriendlyName(column, "Prefix", ACTData.ACTTableName.SalesOpportunity.ToString)))
 
                     End If
                 End If
@@ -656,7 +656,7 @@ Partial Public Class frmColorRulesGeneric
             For n = 0 To (mTable.Columns.Count - 1)
                 column = mTable.Columns.GetColumnInPosition(n)
                 If column.Visible Then
-                    columns2.Add(New Objects.ObjectNamed(column, Sorting.GetColumnFriendlyName(column, "Prefix", ACTData.ACTTableName.SalesOpportunity.ToString)))
+                    columns2.Add(New Classes.Objects.ObjectNamed(column, Sorting.GetColumnFriendlyName(column, "Prefix", ACTData.ACTTableName.SalesOpportunity.ToString)))
                 End If
             Next
             Me.cmbFieldsSelect.DataSource = columns2

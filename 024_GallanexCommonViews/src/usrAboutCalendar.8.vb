@@ -296,7 +296,7 @@ Partial Public Class usrAboutCalendar
                 PreferencesToolkit = New Preferences_Impact((System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\Gallanex Impact V4\\Gallanex.UI.Toolkit\"), HostFramework.SupplementalFileManager.Workgroup.Path.ToString)
                 PreferencesToolkit.CurrentDatabaseName = HostFramework.CurrentDatabase
 
-                CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, Nothing, oFrm.TemplateName, oFrm.TemplateLocation, PreferencesToolkit)
+                Classes.CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, Nothing, oFrm.TemplateName, oFrm.TemplateLocation, PreferencesToolkit)
 
                 ' Re-read so later lookups such as OpenEditInterface see the newly defined table.
                 oDSSubEntities = PreferencesToolkit.GetSubEntitiesDataSet(HostFramework)
@@ -398,9 +398,9 @@ Partial Public Class usrAboutCalendar
             ' The two trailing designer flags are True only when InstallTemplates returns an empty
             ' string.
             If InstallTemplates(sFileName, sTemplateName) = String.Empty Then
-                oDES = New Gallanex.UI.Designer.DesignerShell(sFileName, Me.FindForm, sCustomEntityName, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomEntityName), True, True)
+                oDES = New Gallanex.UI.Designer.DesignerShell(sFileName, Me.FindForm, sCustomEntityName, HostFramework, Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomEntityName), True, True)
             Else
-                oDES = New Gallanex.UI.Designer.DesignerShell(sFileName, Me.FindForm, sCustomEntityName, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomEntityName), False, False)
+                oDES = New Gallanex.UI.Designer.DesignerShell(sFileName, Me.FindForm, sCustomEntityName, HostFramework, Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomEntityName), False, False)
             End If
 
             Try
@@ -486,7 +486,7 @@ Partial Public Class usrAboutCalendar
             ' and the error is logged.
             sName = DirectCast(Me.cboProjectCustomTable.SelectedItem, CustomEntityDescriptor).Name
 
-            oDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sName)
+            oDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sName)
 
             Dim oRow As DataRow
 
@@ -520,7 +520,7 @@ Partial Public Class usrAboutCalendar
             Dim sName As String
             sName = DirectCast(Me.cboProjectCustomTable.SelectedItem, CustomEntityDescriptor).Name
 
-            CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, sName, Nothing, Nothing, Nothing)
+            Classes.CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, sName, Nothing, Nothing, Nothing)
 
             LoadPreferences()
 
@@ -561,7 +561,7 @@ Partial Public Class usrAboutCalendar
 
                 sName = CStr(GridEXActivityTypesProjects.GetRow.DataRow.Item("Name"))
 
-                oDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sName)
+                oDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sName)
                 If Not (oDescriptor Is Nothing) Then
                     oManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oDescriptor)
                 End If
@@ -569,7 +569,7 @@ Partial Public Class usrAboutCalendar
             End If
 
             If System.IO.File.Exists(sFileName) Then
-                Dim oDESDefine As New Gallanex.UI.Designer.DesignerShell(sFileName, Nothing, sNameShort, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sNameShort), False, False)
+                Dim oDESDefine As New Gallanex.UI.Designer.DesignerShell(sFileName, Nothing, sNameShort, HostFramework, Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sNameShort), False, False)
                 oDESDefine.ShowDialog(HostApplication)
                 ' Disposed here because ShowDialog does not dispose the form.
                 oDESDefine.Dispose()

@@ -127,8 +127,8 @@ Partial Public Class usrAboutCompanyList
             If PreferencesCompany.GetValue("FormFloat") = "TRUE" Then UiChkFloat.Checked = True
             ' Setting Checked here can raise uiChkSharePreferences_CheckedChanged, which writes
             ' SharedPreferences and refills txtNetWorkPaths.
-            uiChkSharePreferences.Checked = PreferencesCompany.SharedPreferences
-            If PreferencesCompany.SharedPreferences = "TRUE" Then
+            uiChkSharePreferences.Checked = PreferencesCompany.ImpactSharedPreferences
+            If PreferencesCompany.ImpactSharedPreferences = "TRUE" Then
                 txtNetWorkPaths.Text = PreferencesCompany.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesCompany.PreferenceFolder
@@ -176,8 +176,8 @@ Partial Public Class usrAboutCompanyList
 
     Private Sub uiChkSharePreferences_CheckedChanged(sender As Object, e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
         Try
-            PreferencesCompany.SharedPreferences = uiChkSharePreferences.Checked
-            If PreferencesCompany.SharedPreferences Then
+            PreferencesCompany.ImpactSharedPreferences = uiChkSharePreferences.Checked
+            If PreferencesCompany.ImpactSharedPreferences Then
                 txtNetWorkPaths.Text = PreferencesCompany.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesCompany.PreferenceFolder

@@ -122,9 +122,9 @@ Public Class usrAboutContactList
             ' Only "TRUE" checks the box; any other stored value leaves it unchecked.
             If PreferencesContactList.GetValue("FormFloat") = "TRUE" Then UiChkFloat.Checked = True
 
-            uiChkSharePreferences.Checked = PreferencesContactList.SharedPreferences
+            uiChkSharePreferences.Checked = PreferencesContactList.ImpactSharedPreferences
 
-            If PreferencesContactList.SharedPreferences = "TRUE" Then
+            If PreferencesContactList.ImpactSharedPreferences = "TRUE" Then
                 txtNetWorkPaths.Text = PreferencesContactList.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesContactList.PreferenceFolder
@@ -165,9 +165,9 @@ Public Class usrAboutContactList
     Private Sub uiChkSharePreferences_CheckedChanged(sender As Object, e As EventArgs) Handles uiChkSharePreferences.CheckedChanged
         Try
             ' Toggling writes the flag at once, then shows the shared or local folder to match.
-            PreferencesContactList.SharedPreferences = uiChkSharePreferences.Checked
+            PreferencesContactList.ImpactSharedPreferences = uiChkSharePreferences.Checked
 
-            If PreferencesContactList.SharedPreferences Then
+            If PreferencesContactList.ImpactSharedPreferences Then
                 txtNetWorkPaths.Text = PreferencesContactList.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesContactList.PreferenceFolder

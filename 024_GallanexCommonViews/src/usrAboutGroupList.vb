@@ -126,9 +126,9 @@ Public Class usrAboutGroupList
             ' Only a stored "TRUE" changes the box; otherwise it keeps its unchecked designer
             ' default.
             If PreferencesGroup.GetValue("FormFloat") = "TRUE" Then UiChkFloat.Checked = True
-            uiChkSharePreferences.Checked = PreferencesGroup.SharedPreferences
+            uiChkSharePreferences.Checked = PreferencesGroup.ImpactSharedPreferences
 
-            If PreferencesGroup.SharedPreferences = CBool("TRUE") _
+            If PreferencesGroup.ImpactSharedPreferences = CBool("TRUE") _
             Then txtNetWorkPaths.Text = PreferencesGroup.PreferenceFolderShared Else txtNetWorkPaths.Text = PreferencesGroup.PreferenceFolder
 
             Me.chkEnhanceActivityTab.Checked = IIf(PreferencesGroup.GetValue("CurrentView.EnhanceActitityTab") = "TRUE", True, False)
@@ -170,8 +170,8 @@ Public Class usrAboutGroupList
     ''' </summary>
     Private Sub uiChkSharePreferences_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
         Try
-            PreferencesGroup.SharedPreferences = uiChkSharePreferences.Checked
-            If PreferencesGroup.SharedPreferences Then
+            PreferencesGroup.ImpactSharedPreferences = uiChkSharePreferences.Checked
+            If PreferencesGroup.ImpactSharedPreferences Then
                 txtNetWorkPaths.Text = PreferencesGroup.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesGroup.PreferenceFolder

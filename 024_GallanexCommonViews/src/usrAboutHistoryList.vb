@@ -104,9 +104,9 @@ Public Class usrAboutHistoryList
             ' uiChkSharePreferences is wired with Handles, so this assignment can already run
             ' uiChkSharePreferences_CheckedChanged during construction, which writes
             ' SharedPreferences back and fills txtNetWorkPaths.
-            uiChkSharePreferences.Checked = PreferencesHistory.SharedPreferences
+            uiChkSharePreferences.Checked = PreferencesHistory.ImpactSharedPreferences
 
-            If PreferencesHistory.SharedPreferences = "TRUE" Then
+            If PreferencesHistory.ImpactSharedPreferences = "TRUE" Then
                 txtNetWorkPaths.Text = PreferencesHistory.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesHistory.PreferenceFolder
@@ -141,9 +141,9 @@ Public Class usrAboutHistoryList
 
     Private Sub uiChkSharePreferences_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
         Try
-            PreferencesHistory.SharedPreferences = uiChkSharePreferences.Checked
+            PreferencesHistory.ImpactSharedPreferences = uiChkSharePreferences.Checked
 
-            If PreferencesHistory.SharedPreferences Then
+            If PreferencesHistory.ImpactSharedPreferences Then
                 txtNetWorkPaths.Text = PreferencesHistory.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesHistory.PreferenceFolder

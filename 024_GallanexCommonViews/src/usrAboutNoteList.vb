@@ -121,10 +121,10 @@ Partial Public Class usrAboutNoteList
             End If
 
 
-            uiChkSharePreferences.Checked = PreferencesNote.SharedPreferences
+            uiChkSharePreferences.Checked = PreferencesNote.ImpactSharedPreferences
 
 
-            If PreferencesNote.SharedPreferences = "TRUE" Then
+            If PreferencesNote.ImpactSharedPreferences = "TRUE" Then
                 txtNetWorkPaths.Text = PreferencesNote.PreferenceFolderShared
             Else
                 txtNetWorkPaths.text = PreferencesNote.PreferenceFolder
@@ -172,8 +172,8 @@ Partial Public Class usrAboutNoteList
     ''' </summary>
     Private Sub uiChkSharePreferences_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
         Try
-            PreferencesNote.SharedPreferences = CBool(uiChkSharePreferences.Checked)
-            If PreferencesNote.SharedPreferences Then
+            PreferencesNote.ImpactSharedPreferences = CBool(uiChkSharePreferences.Checked)
+            If PreferencesNote.ImpactSharedPreferences Then
                 txtNetWorkPaths.Text = PreferencesNote.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesNote.PreferenceFolder

@@ -149,7 +149,7 @@ Public Class usrAboutReportRuntime
                 UiChkUseCategory.Checked = True
             End If
 
-            If PreferencesReportRuntime.SharedPreferences = "TRUE" Then
+            If PreferencesReportRuntime.ImpactSharedPreferences = "TRUE" Then
                 txtNetWorkPaths.Text = PreferencesReportRuntime.PreferenceFolderShared
             Else
                 txtNetWorkPaths.Text = PreferencesReportRuntime.PreferenceFolder

@@ -222,7 +222,7 @@ Public Class usrAboutTasks
   Private Sub PopulateDropDownCustomTable()
     Try
       ' Items are the descriptor objects themselves; DisplayMember only controls the text shown.
-      For Each objCustomEntityDescriptor As Object In CType(CustomSubEntity.GetCustomSubEntities(HostFramework, False), List(Of Object))
+      For Each objCustomEntityDescriptor As Object In CType(Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False), List(Of Object))
         Me.cboProjectCustomTable.Items.Add(objCustomEntityDescriptor)
       Next
       cboProjectCustomTable.DisplayMember = "DisplayName"
@@ -486,7 +486,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
   End Sub
 
   Private Sub uiBtnExtendedFields_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY, Nothing, Nothing, Nothing)
+    Classes.CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY, Nothing, Nothing, Nothing)
 
   End Sub
 
@@ -510,7 +510,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
       ' With no table selected the cast yields Nothing and reading Name throws. The catch logs it
       ' and no editor opens.
       Dim sCustomTableName As String = CType(Me.cboProjectCustomTable.SelectedItem, Act.Framework.CustomEntities.CustomEntityDescriptor).Name
-      oCustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableName)
+      oCustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableName)
       If Not oDSSubEntities.Tables.Count = 0 Then
         ' CustomViews rows are matched to the table name ignoring case. The whole sub-entity
         ' dataset is saved only when the editor returns Yes.
@@ -535,7 +535,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
 
       ' With no table selected, reading Name throws; the catch logs it and no editor opens.
       Dim sCustomTableName As String = CType(Me.cboProjectCustomTable.SelectedItem, Act.Framework.CustomEntities.CustomEntityDescriptor).Name
-      CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, sCustomTableName, Nothing, Nothing, Nothing)
+      Classes.CustomSubEntity.OpenDefineEntityGallanex(HostApplication, HostFramework, sCustomTableName, Nothing, Nothing, Nothing)
       LoadPreferences()
     Catch ex As Exception
       LogError.Write(ex, "EditTable")
@@ -559,7 +559,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
         'Try to find the activity data
 
         Dim sCustomTableToCopy As String = Me.GridEXActivityTypesProjects.GetRow.DataRow.item("Name")
-        Dim oCustomEntityDescriptor As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableToCopy)
+        Dim oCustomEntityDescriptor As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableToCopy)
         If Not oCustomEntityDescriptor Is Nothing Then
           Dim oCustomEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oCustomEntityDescriptor)
         End If
@@ -568,7 +568,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
       ' The designer opens only when the .dly form file already exists; otherwise the click shows
       ' nothing.
       If File.Exists(sDefaultFileNameMaster) Then
-        Dim oCustomEntity As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableName)
+        Dim oCustomEntity As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTableName)
         Dim myForm As New Gallanex.UI.Designer.DesignerShell(sDefaultFileNameMaster, Nothing, sCustomTableName, HostFramework, oCustomEntity, False, False)
         myForm.ShowDialog(HostApplication)
         myForm.Dispose()
@@ -609,9 +609,9 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
       ' An empty result from InstallTemplates opens the designer with the flags True, True; any
       ' other result passes False, False.
       If Activities.InstallTemplates(sPreferenceFile, sPreferenceFilePrefix) = String.Empty Then
-        myForm = New Gallanex.UI.Designer.DesignerShell(sPreferenceFile, Me.FindForm(), sCustomTable, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTable), True, True)
+        myForm = New Gallanex.UI.Designer.DesignerShell(sPreferenceFile, Me.FindForm(), sCustomTable, HostFramework, Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTable), True, True)
       Else
-        myForm = New Gallanex.UI.Designer.DesignerShell(sPreferenceFile, Me.FindForm(), sCustomTable, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTable), False, False)
+        myForm = New Gallanex.UI.Designer.DesignerShell(sPreferenceFile, Me.FindForm(), sCustomTable, HostFramework, Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sCustomTable), False, False)
       End If
 
       Try

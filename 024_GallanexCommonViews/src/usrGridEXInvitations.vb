@@ -69,7 +69,7 @@ Public Class usrGridEXInvitations
 
                     ' The task list refreshes only when the clear dialog returns OK. Cancelling
                     ' leaves it as it was.
-                    If ClearActivity(HostFramework, clickedActivity, HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(clickedActivity.AccessorActivityId), activityEditStyle) = Windows.Forms.DialogResult.OK Then
+                    If ClearActivity(HostApplication, HostFramework, clickedActivity, HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(clickedActivity.AccessorActivityId), activityEditStyle) = Windows.Forms.DialogResult.OK Then
                         UsrViewTaskList.RefreshTaskListPlus()
                     End If
 

@@ -356,10 +356,10 @@ Partial Public Class UsrViewCalendar
             Dim EntityManagerExtended As CustomSubEntityManager(Of CustomSubEntityGallanex)
             ' Both entity managers are looked up on every call, because this shared method has no
             ' instance fields to reuse.
-            EntityManagerExtended = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            EntityManagerExtended = Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
 
             Dim EntityManagerRelation As CustomSubEntityManager(Of CustomSubEntityGallanex)
-            EntityManagerRelation = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+            EntityManagerRelation = Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
 
             Gallanex.Common.Classes.Activities.NewActivity(HostApplication, HostFramework, EntityDataMode, ActivityType, StartTime, EndTime, CDG, EditStyle, EntityManagerExtended, EntityManagerRelation)
 

@@ -73,7 +73,7 @@ Partial Public Class UsrViewCalendar
                 ' String.Empty, so this test also sends Nothing to the Else branch.
                 If EntityNameProject <> String.Empty Then
                     If _EntityManagerProject Is Nothing Then
-                        Dim Descriptor As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityNameProject)
+                        Dim Descriptor As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityNameProject)
                         ' If no descriptor is found the field stays Nothing, so the lookup is
                         ' tried again on the next read instead of caching the failure.
                         If Not Descriptor Is Nothing Then _EntityManagerProject = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(Descriptor)
@@ -136,7 +136,7 @@ Partial Public Class UsrViewCalendar
             If _EntityManagerExtended Is Nothing Then
                 ' The extended-activity manager is looked up once and then reused until replaced
                 ' through the setter.
-                _EntityManagerExtended = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+                _EntityManagerExtended = Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
             End If
             Return _EntityManagerExtended
         End Get
@@ -149,7 +149,7 @@ Partial Public Class UsrViewCalendar
         Get
             If _EntityManagerRelation Is Nothing Then
                 ' The relation manager is looked up once and then reused.
-                _EntityManagerRelation = CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+                _EntityManagerRelation = Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
             End If
             Return _EntityManagerRelation
         End Get

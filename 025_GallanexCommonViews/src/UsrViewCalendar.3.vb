@@ -38,7 +38,7 @@ Partial Public Class UsrViewCalendar
 #Region " Properties "
 
    Private HostApplication As Object    ' Act.UI.ActApplication UI's Class.
-   Private HostFramework As Act.Framework.ActFramework
+   Friend HostFramework As Act.Framework.ActFramework
    Private _EntityViewMode As GallanexEnumorators.EntityViewMode = GallanexEnumorators.EntityViewMode.BaseForm
    Private _EntityTabMode As GallanexEnumorators.EntityTabMode = GallanexEnumorators.EntityTabMode.Single
    Private BaseTeamCommand As New UICommand
@@ -76,9 +76,9 @@ Partial Public Class UsrViewCalendar
    Dim odsTypes As New Rules
    Dim odsAvailUsers As New Rules
    Dim oDSCalendarOptions As New Rules
-   Dim oDSCalendarFilters As New Rules
+   Friend oDSCalendarFilters As New Rules
    Dim oDSCalendarGoogle As New Rules
-   Dim odsTypesEditForms As New Rules
+   Friend odsTypesEditForms As New Rules
    Dim odsTypesProjects As New Rules
 #End Region
 

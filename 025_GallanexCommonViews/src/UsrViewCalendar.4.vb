@@ -430,7 +430,7 @@ Partial Public Class UsrViewCalendar
             Criteria = New IFilterCriteria() { _
                                 CriteriaProjectDates(StartDateFieldDescriptor, EndDateFieldDescriptor, VisibleStartDate, VisibleEndDate)}
 
-            Dim EntityList As CustomEntityList(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityList(EntityManagerProject, Sorts, Criteria)
+            Dim EntityList As CustomEntityList(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityList(EntityManagerProject, Sorts, Criteria)
 
 
             Dim CalDate As String
@@ -531,9 +531,9 @@ Partial Public Class UsrViewCalendar
                                 Dim SubEntityCustomTasksBetweenEndDate As CustomEntityFieldDescriptor
                                 Dim SubEntityCustomTasksBetweenDescription As CustomEntityFieldDescriptor
 
-                                SubEntityCustomTasksBetweenStartDate = CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarStartDate, e.EntityManager)
-                                SubEntityCustomTasksBetweenEndDate = CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarEndDate, e.EntityManager)
-                                SubEntityCustomTasksBetweenDescription = CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarDescription, e.EntityManager)
+                                SubEntityCustomTasksBetweenStartDate = Classes.CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarStartDate, e.EntityManager)
+                                SubEntityCustomTasksBetweenEndDate = Classes.CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarEndDate, e.EntityManager)
+                                SubEntityCustomTasksBetweenDescription = Classes.CustomSubEntity.GetFieldDescriptorByANYString(CalendarRow.CalendarDescription, e.EntityManager)
 
                                 If SubEntityCustomTasksBetweenStartDate IsNot Nothing And _
                                     SubEntityCustomTasksBetweenEndDate IsNot Nothing And _

@@ -84,7 +84,7 @@ Partial Public Class UsrViewCalendar
                     ' The interactions views always open the Act! dialog, whatever edit form
                     ' the type is set to use.
                     If EntityViewMode = EntityViewMode.InteractionsByActivityDateTime Or EntityViewMode = EntityViewMode.InteractionsByActivityDate Then
-                        editStyle = Classes.Activities.EditStyle.ES_ACT_DIALOG
+                        editStyle = Classes.Activities.EditStyle.ACT
                     End If
 
                     ' Ctrl+Alt forces the full dialog and overrides both earlier choices, so
@@ -151,7 +151,7 @@ Partial Public Class UsrViewCalendar
                 If EntityViewMode = EntityViewMode.InteractionsByActivityDateTime Or EntityViewMode = EntityViewMode.InteractionsByActivityDate Then
                     Dim sapp As Janus.Windows.Schedule.ScheduleAppointment = sender.SelectedAppointments(0)
                     Dim Activity As Activity = sapp.Tag
-                    Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, ShowDetails, Classes.Activities.EditStyle.ES_ACT_DIALOG, EntityManagerExtended, EntityManagerRelation)
+                    Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, ShowDetails, Classes.Activities.EditStyle.ACT, EntityManagerExtended, EntityManagerRelation)
                 Else
                     Dim Activity As Activity = sender.SelectedAppointments(0).Tag
 
@@ -336,7 +336,7 @@ Partial Public Class UsrViewCalendar
                     Cursor.Current = Cursors.WaitCursor
                     Dim EditStyle As Classes.Activities.EditStyle = Classes.Activities.GetEditStyle(odsTypesEditForms, Activity.TypeName)
                     If EntityViewMode = EntityViewMode.InteractionsByActivityDateTime Or EntityViewMode = EntityViewMode.InteractionsByActivityDate Then
-                        EditStyle = Classes.Activities.EditStyle.ES_ACT_DIALOG
+                        EditStyle = Classes.Activities.EditStyle.ACT
                     End If
 
                     If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then

@@ -425,7 +425,7 @@ Partial Public Class UsrViewTaskList
          ' Notifications stay suspended across both the bulk change and the refresh. They are
          ' resumed only after the refresh has run.
          HostFramework.Activities.SuspendNotification()
-         ChangeActivities(HostFramework, usrGridEXActivities.GridExActivities, "PRIORITY")
+         ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "PRIORITY")
          ' Each bulk change sets SkipRefresh to False before RefreshTaskListPlus, except
          ' OpenReschedule.
          SkipRefresh = False
@@ -439,7 +439,7 @@ Partial Public Class UsrViewTaskList
    Private Sub mnuChangeType_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuChangeType.Click
       Try
          HostFramework.Activities.SuspendNotification()
-         ChangeActivities(HostFramework, usrGridEXActivities.GridExActivities, "TYPE")
+         ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "TYPE")
          SkipRefresh = False
          RefreshTaskListPlus()
          HostFramework.Activities.ResumeNotification()
@@ -453,7 +453,7 @@ Partial Public Class UsrViewTaskList
          HostFramework.Activities.SuspendNotification()
          ' The empty mode string selects the regarding change. openReplace passes the same
          ' string and does the same work.
-         ChangeActivities(HostFramework, usrGridEXActivities.GridExActivities, "")
+         ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "")
          SkipRefresh = False
          RefreshTaskListPlus()
          HostFramework.Activities.ResumeNotification()
@@ -465,7 +465,7 @@ Partial Public Class UsrViewTaskList
    Private Sub openReplace()
       Try
          HostFramework.Activities.SuspendNotification()
-         ChangeActivities(HostFramework, usrGridEXActivities.GridExActivities, "")
+         ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "")
          SkipRefresh = False
          RefreshTaskListPlus()
          HostFramework.Activities.ResumeNotification()

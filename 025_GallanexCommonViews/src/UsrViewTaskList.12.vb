@@ -542,7 +542,7 @@ Partial Public Class UsrViewTaskList
 
     Private Sub GridEXDateRange_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles GridEXDateRange.Paint
 
-        Dim f As GridEX = CType(sender, GridEX)
+        Dim f As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
         If f.Visible = True Then
         End If
     End Sub

@@ -341,7 +341,7 @@ Partial Public Class UsrViewTaskList
 
 
     Private Sub OpenHelp()
-        Process.Start("http://www.vendor.example/Help.aspx")
+        System.Diagnostics.Process.Start("http://www.vendor.example/Help.aspx")
     End Sub
 
     Public Sub OpenMapit()

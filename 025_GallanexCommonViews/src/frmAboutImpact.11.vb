@@ -27,108 +27,108 @@ Partial Public Class frmAboutImpact
             Dim descriptor As CustomEntityDescriptor = cboActivityAttachedTo.SelectedItem
 
             Dim oManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-            oManager = CustomSubEntity.GetEntityManager(HostFramework, descriptor.Name)
+            oManager = Classes.CustomSubEntity.GetEntityManager(HostFramework, descriptor.Name)
 
             ' Lookup is by alias, so a field that exists under another alias counts as missing.
             ' Each miss adds a line "alias (type)" that starts with vbCr.
-            Dim oFieldACount As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Count", oManager)
+            Dim oFieldACount As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Count", oManager)
             If oFieldACount Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Count (number)"
             End If
 
-            Dim oFieldACountOpen As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Open", oManager)
+            Dim oFieldACountOpen As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Open", oManager)
             If oFieldACountOpen Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Count Open (number)"
             End If
 
-            Dim oFieldACountClosed As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Closed", oManager)
+            Dim oFieldACountClosed As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Closed", oManager)
             If oFieldACountClosed Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Count Closed (number)"
             End If
 
-            Dim oFieldACountPercent As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Percentage", oManager)
+            Dim oFieldACountPercent As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Count Percentage", oManager)
             If oFieldACountPercent Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Count Percentage (decimal)"
             End If
 
-            Dim oFieldADur As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration", oManager)
+            Dim oFieldADur As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration", oManager)
             If oFieldADur Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Duration (number)"
             End If
 
-            Dim oFieldADurOpen As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Open", oManager)
+            Dim oFieldADurOpen As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Open", oManager)
             If oFieldADurOpen Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Duration Open (number)"
             End If
 
-            Dim oFieldADurClosed As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Closed", oManager)
+            Dim oFieldADurClosed As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Closed", oManager)
             If oFieldADurClosed Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Duration Closed (number)"
             End If
 
-            Dim oFieldADurPercent As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Percentage", oManager)
+            Dim oFieldADurPercent As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Duration Percentage", oManager)
             If oFieldADurPercent Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Duration Percentage (decimal)"
             End If
 
-            Dim oFieldABCount As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count", oManager)
+            Dim oFieldABCount As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count", oManager)
             If oFieldABCount Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Count (number)"
             End If
 
-            Dim oFieldABCountOpen As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Open", oManager)
+            Dim oFieldABCountOpen As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Open", oManager)
             If oFieldABCountOpen Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Count Open (number)"
             End If
 
-            Dim oFieldABCountClosed As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Closed", oManager)
+            Dim oFieldABCountClosed As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Closed", oManager)
             If oFieldABCountClosed Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Count Closed (number)"
             End If
 
-            Dim oFieldABCountPercent As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Percentage", oManager)
+            Dim oFieldABCountPercent As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Count Percentage", oManager)
             If oFieldABCountPercent Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Count Percentage (decimal)"
             End If
 
-            Dim oFieldABDur As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration", oManager)
+            Dim oFieldABDur As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration", oManager)
             If oFieldABDur Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Duration (number)"
             End If
 
-            Dim oFieldABDurOpen As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Open", oManager)
+            Dim oFieldABDurOpen As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Open", oManager)
             If oFieldABDurOpen Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Duration Open (number)"
             End If
 
-            Dim oFieldABDurClosed As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Closed", oManager)
+            Dim oFieldABDurClosed As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Closed", oManager)
             If oFieldABDurClosed Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Duration Closed (number)"
             End If
 
-            Dim oFieldABDurPercent As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Percentage", oManager)
+            Dim oFieldABDurPercent As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Billable Duration Percentage", oManager)
             If oFieldABDurPercent Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Billable Duration Percentage (decimal)"
             End If
 
 
-            Dim oFieldANextDate As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("Activities Next Date", oManager)
+            Dim oFieldANextDate As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Activities Next Date", oManager)
             If oFieldANextDate Is Nothing Then
                 isFieldMissing = True
                 message += vbCr + "Activities Next Date (date)"
@@ -187,19 +187,19 @@ Partial Public Class frmAboutImpact
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count", "Activities Count", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count", "Activities Count", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Count Open"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Open", "Activities Count Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Open", "Activities Count Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Count Closed"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Closed", "Activities Count Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 6, 2, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Closed", "Activities Count Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 6, 2, True, False, 0, Nothing, Nothing)
 
                                 ' Percentage fields are created as Number_Decimal with the
                                 ' arguments 6 and 2. The plain count and duration fields below are
@@ -208,7 +208,7 @@ Partial Public Class frmAboutImpact
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Percentage", "Activities Count Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Count Percentage", "Activities Count Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
 
                                 ' The duration fields use the same length and flags as the count
                                 ' fields; only the name and alias change.
@@ -216,73 +216,73 @@ Partial Public Class frmAboutImpact
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration", "Activities Duration", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration", "Activities Duration", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Duration Open"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Open", "Activities Duration Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Open", "Activities Duration Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Duration Closed"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Closed", "Activities Duration Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Closed", "Activities Duration Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Duration Percentage"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Percentage", "Activities Duration Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Duration Percentage", "Activities Duration Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Count"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count", "Activities Billable Count", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count", "Activities Billable Count", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Count Open"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Open", "Activities Billable Count Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Open", "Activities Billable Count Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Count Closed"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Closed", "Activities Billable Count Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Closed", "Activities Billable Count Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Count Percentage"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Percentage", "Activities Billable Count Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Count Percentage", "Activities Billable Count Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Duration"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration", "Activities Billable Duration", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration", "Activities Billable Duration", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Duration Open"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Open", "Activities Billable Duration Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Open", "Activities Billable Duration Open", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Duration Closed"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Closed", "Activities Billable Duration Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Closed", "Activities Billable Duration Closed", Act.Framework.Database.FieldDataType.Number_Integer, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
                                 oFrm.lblTitle.Text = "Calculated field: Activities Billable Duration Percentage"
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Percentage", "Activities Billable Duration Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Billable Duration Percentage", "Activities Billable Duration Percentage", Act.Framework.Database.FieldDataType.Number_Decimal, 8, 6, 2, True, False, 0, Nothing, Nothing)
 
                                 ' Next Date is the only field of type Date. It still passes a
                                 ' length of 8 and zeros for the two decimal arguments.
@@ -290,7 +290,7 @@ Partial Public Class frmAboutImpact
                                 oFrm.ProgressBar1.PerformStep()
                                 Application.DoEvents()
                                 'create the FieldDescriptor
-                                CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Next Date", "Activities Next Date", Act.Framework.Database.FieldDataType.Date, 8, 0, 0, True, False, 0, Nothing, Nothing)
+                                Classes.CustomSubEntity.SubEntityFieldCreate(HostFramework, descriptor, "Activities Next Date", "Activities Next Date", Act.Framework.Database.FieldDataType.Date, 8, 0, 0, True, False, 0, Nothing, Nothing)
 
 
 

@@ -84,7 +84,7 @@ Partial Public Class frmAboutImpact
 		   ByVal PreferencesCompanyList As Common.Classes.Preferences_View, _
 		   ByVal PreferencesCalendar As Preferences_Calendar, _
 		   ByVal PreferencesTask As Preferences_TaskList, _
-		   ByVal PreferencesOpportunityList As Preferences_View, _
+		   ByVal PreferencesOpportunityList As Object, _
 		   ByVal PreferencesReportRuntime As Preferences_View, _
 		   ByVal PreferencesMemory As Preferences_Memory)
 

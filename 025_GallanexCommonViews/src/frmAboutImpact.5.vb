@@ -29,7 +29,7 @@ Partial Public Class frmAboutImpact
        Handles cboActivityAttachedTo.SelectedIndexChanged
 
         Try
-            Dim appSelectedEntity As CustomEntityDescriptor = CType(cboActivityAttachedTo.SelectedItem, CustomEntityDescriptor)
+            Dim appSelectedEntity As Act.Framework.CustomEntities.CustomEntityDescriptor = CType(cboActivityAttachedTo.SelectedItem, Act.Framework.CustomEntities.CustomEntityDescriptor)
             Dim appEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Classes.CustomSubEntityGallanex)
             Dim appEntityFieldDescriptor As Act.Framework.MutableEntities.MutableEntityFieldDescriptor
             Dim appCalculateCustom As String
@@ -82,7 +82,7 @@ Partial Public Class frmAboutImpact
     ''' the XML type files.
     ''' </summary>
     Private Sub SavePreferences()
-        Dim appSelectedEntity As CustomEntityDescriptor
+        Dim appSelectedEntity As Act.Framework.CustomEntities.CustomEntityDescriptor
         Dim appOldCursor As Cursor
         Dim appCalculateCustom As String
         Dim appCalculateDefault As String
@@ -101,7 +101,7 @@ Partial Public Class frmAboutImpact
             ' The custom table name is written only when a table is selected. Otherwise the stored
             ' value is left as it was.
             If cboActivityAttachedTo.SelectedItem IsNot Nothing Then
-                appSelectedEntity = CType(cboActivityAttachedTo.SelectedItem, CustomEntityDescriptor)
+                appSelectedEntity = CType(cboActivityAttachedTo.SelectedItem, Act.Framework.CustomEntities.CustomEntityDescriptor)
                 Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable", appSelectedEntity.DisplayName)
             End If
             odsTypesEditForms.WriteXml(Preferences.xmlFileNameCalendarTypesEditForm, XmlWriteMode.WriteSchema)
@@ -255,7 +255,7 @@ Partial Public Class frmAboutImpact
 
             ' Saves the index as text, so "-1" is stored when nothing is selected.
             Preferences.SetValue("RadiusDistanceType", CType(cboRadiusDistanceType.SelectedIndex, String))
-            appSelectedEntity = CType(cboActivityAttachedTo.SelectedItem, CustomEntityDescriptor)
+            appSelectedEntity = CType(cboActivityAttachedTo.SelectedItem, Act.Framework.CustomEntities.CustomEntityDescriptor)
             ' The inner Try keeps a failure in the calculation lists, such as no table selected
             ' (appSelectedEntity is Nothing), from skipping the PreferencesSaved event below. Such
             ' a failure is swallowed without being logged.
@@ -267,14 +267,14 @@ Partial Public Class frmAboutImpact
                     ' Builds the same "Alias;" list that the SelectedIndexChanged handler parses,
                     ' e.g. two checked fields "Budget" and "Cost" give "Budget;Cost;". Only
                     ' Checked counts here, not Indeterminate.
-                    If lstActitityCalcsCustom.GetItemCheckState(appFieldCount) = Windows.Forms.CheckState.Checked Then appCalculateCustom += CType(lstActitityCalcsCustom.Items(appFieldCount), CustomEntityFieldDescriptor).Alias + ";"
+                    If lstActitityCalcsCustom.GetItemCheckState(appFieldCount) = Windows.Forms.CheckState.Checked Then appCalculateCustom += CType(lstActitityCalcsCustom.Items(appFieldCount), Act.Framework.CustomEntities.CustomEntityFieldDescriptor).Alias + ";"
                 Next
                 Preferences.SetValue("SubEntity.ActivityFields.ToCalculateUp.Custom." + appSelectedEntity.Name, appCalculateCustom)
 
                 'Calculate fields up... for default fields
                 appCalculateDefault = String.Empty
                 For appFieldMath = 0 To lstActitityCalcsDefault.Items.Count - 1
-                    If lstActitityCalcsDefault.GetItemCheckState(appFieldMath) = Windows.Forms.CheckState.Checked Then appCalculateDefault += CType(lstActitityCalcsDefault.Items(appFieldMath), CustomEntityFieldDescriptor).Alias + ";"
+                    If lstActitityCalcsDefault.GetItemCheckState(appFieldMath) = Windows.Forms.CheckState.Checked Then appCalculateDefault += CType(lstActitityCalcsDefault.Items(appFieldMath), Act.Framework.CustomEntities.CustomEntityFieldDescriptor).Alias + ";"
                 Next
                 Preferences.SetValue("SubEntity.ActivityFields.ToCalculateUp.Default." + appSelectedEntity.Name, appCalculateDefault)
             Catch ex As Exception
@@ -454,7 +454,7 @@ Partial Public Class frmAboutImpact
             ' sender is read late-bound, so this only works for a control that has a Checked
             ' property.
             If sender.checked = True Then
-                Dim appCustomEntityDescriptor As CustomEntityDescriptor
+                Dim appCustomEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor
                 appCustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, "ActivityHistory")
                 If appCustomEntityDescriptor Is Nothing Then
                     If MessageBox.Show("A table named 'ActivityHistory' needs to be created for this option to be turned on." + vbCr + vbCr + "Create the table now?", _

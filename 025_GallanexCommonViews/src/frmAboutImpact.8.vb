@@ -319,7 +319,7 @@ Partial Public Class frmAboutImpact
                     ' CustomTableSuccessful.
                     Try
                         'Check to see if a zip is password protected.
-                        myCustomTableList = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, templatePath, gPassword)
+                        myCustomTableList = Classes.CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, templatePath, gPassword)
                     Catch exNotPWEx As Exception
                         CustomTableSuccessful = True
                     End Try
@@ -332,7 +332,7 @@ Partial Public Class frmAboutImpact
                             If PwDialog.ShowDialog = DialogResult.OK Then
                                 gPassword = PwDialog.getPassword
                             End If
-                            myCustomTableList = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, templatePath, gPassword)
+                            myCustomTableList = Classes.CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, templatePath, gPassword)
                         Catch exPWEx11 As Exception
                             ' Password errors are told apart only by exact message text. Any
                             ' failure here ends the install before any table is touched.
@@ -352,7 +352,7 @@ Partial Public Class frmAboutImpact
 
                     For Each myCustomTableName As String In myCustomTableList
 
-                        myEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, myCustomTableName)
+                        myEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, myCustomTableName)
 
                         If Not myEntityDescriptor Is Nothing Then
                             ' Each ParentEntity bit becomes one Addto column in row order. For
@@ -433,7 +433,7 @@ Partial Public Class frmAboutImpact
 
                         ' Answering No to reinstalling an existing table ends the whole
                         ' install, not just this table.
-                        If Not CustomSubEntity.GetCustomEntityDescriptor(HostFramework, CustomTableName) Is Nothing Then
+                        If Not Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, CustomTableName) Is Nothing Then
                             If MessageBox.Show("Custom table named '" & CustomTableName & "' already exist in this database." & vbCr & vbCr & "Do you want to re-install?", "Installation Wizard", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
                                 Exit Sub
                             End If
@@ -450,7 +450,7 @@ Partial Public Class frmAboutImpact
 
                             ' A failed import ends the install at once. Any tables imported
                             ' earlier stay, and the relation tables below are not added.
-                            If Not CustomSubEntity.ImportCustomTableSettings(HostFramework, _
+                            If Not Classes.CustomSubEntity.ImportCustomTableSettings(HostFramework, _
                                                                                 CustomTableDatatableRow("ImportTableName"), _
                                                                                 CustomTableName, _
                                                                                 String.Empty, _
@@ -476,7 +476,7 @@ Partial Public Class frmAboutImpact
                     ' Table templates are read from the Projects folder, the same folder
                     ' Project templates use.
                     templatePath = templateLocation + "Projects\" + lstTemplates.SelectedItem.value
-                    CustomSubEntity.OpenDefineEntityGallanex(HostApplication, _
+                    Classes.CustomSubEntity.OpenDefineEntityGallanex(HostApplication, _
                                                                HostFramework, _
                                                                Nothing, _
                                                                lstTemplates.SelectedItem.value, _

@@ -82,7 +82,7 @@ Partial Public Class frmAboutImpact
         Try
             ' The add-fields button is enabled only while the fields are missing, and the update
             ' buttons only once they exist.
-            If Not ACTData.IsGeocodingFieldsInstalled(HostFramework, False) Then
+            If Not ACTData.IsGeocodingFieldsInstalledContact(HostFramework, False) Then
                 btnGeocodeAddFields.Enabled = True
                 lblGeoCodeheader.Enabled = True
                 btnGeocodeUpdate.Enabled = False
@@ -104,7 +104,7 @@ Partial Public Class frmAboutImpact
 
             'in KM/M
             If Preferences.GetValue("RadiusDistanceType") = String.Empty Then
-                Preferences.SetValue("RadiusDistanceType", CalculationType.Miles)
+                Preferences.SetValue("RadiusDistanceType", DistanceUnit.Miles)
             End If
 
             'Populate combos
@@ -144,7 +144,7 @@ Partial Public Class frmAboutImpact
 
 
     Private Sub btnGeocodeAddFields_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGeocodeAddFields.Click
-        If Not ACTData.IsGeocodingFieldsInstalled(HostFramework, False) Then
+        If Not ACTData.IsGeocodingFieldsInstalledContact(HostFramework, False) Then
             If MessageBox.Show("Fields need to be added to your database for the Geocoding features. " _
                             & "You can remove these fields at any time." & vbCr & vbCr _
                             & "Add fields now?", _
@@ -154,7 +154,7 @@ Partial Public Class frmAboutImpact
                 ' DoEvents lets the wait cursor paint before the blocking field install.
                 Application.DoEvents()
                 ' Passing True installs the fields; the False calls only check for them.
-                ACTData.IsGeocodingFieldsInstalled(HostFramework, True)
+                ACTData.IsGeocodingFieldsInstalledContact(HostFramework, True)
                 MessageBox.Show("Radius fields installed." & vbCr & vbCr _
                                   & "Now select your region from the Radius/Geocoding list and " & vbCr _
                                   & "click 'Install Radius Data' to completed the installation.", _
@@ -170,7 +170,7 @@ Partial Public Class frmAboutImpact
 
     Private Sub btnUpdategeoCodes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGeocodeUpdate.Click
         Try
-            If ACTData.IsGeocodingFieldsInstalled(HostFramework, False) Then
+            If ACTData.IsGeocodingFieldsInstalledContact(HostFramework, False) Then
 
                 Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Application.DoEvents()
@@ -335,7 +335,7 @@ Partial Public Class frmAboutImpact
 
     Private Sub btnGeocodeUpdateALL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGeocodeUpdateALL.Click
         Try
-            If ACTData.IsGeocodingFieldsInstalled(HostFramework, False) Then
+            If ACTData.IsGeocodingFieldsInstalledContact(HostFramework, False) Then
 
                 Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Application.DoEvents()

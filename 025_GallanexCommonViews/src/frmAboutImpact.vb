@@ -81,9 +81,10 @@ Partial Public Class frmAboutImpact
     Friend WithEvents lblActivityCalcCustom As System.Windows.Forms.Label
 
     'Customized Event to get triggered when Preferences are Saved.
-    Private Shared Event PreferencesSaved As CustomEventArgs
+    ' Public, as in 024's copy: the plug-in (Impact's OpenAbout) handles it.
+    Public Shared Event PreferencesSaved As CustomEventArgs
     ''' <summary>
-    ''' Like PreferencesSaved above, this event is Shared and Private, so only code inside this
+    ''' This event is Shared and Private, so only code inside this
     ''' class can raise or handle it. Handlers attach to the type rather than to one form, so a
     ''' handler added through one instance also runs when another instance raises the event. A
     ''' handler stays attached, and keeps its target object alive, until RemoveHandler is called.
@@ -115,7 +116,7 @@ Partial Public Class frmAboutImpact
     Private AssemblyInfoEx As Object
 
     ''' <summary>
-    ''' Five list preferences share the Preferences_View type but sit in separate fields, so each
+    ''' Four list preferences share the Preferences_View type but sit in separate fields, so each
     ''' list has its own reference. All of them start as Nothing until they are assigned.
     ''' </summary>
     Private Preferences As Preferences_Impact
@@ -124,7 +125,9 @@ Partial Public Class frmAboutImpact
     Private PreferencesCompanyList As Preferences_View
     Private PreferencesCalendar As Preferences_Calendar
     Private PreferencesTask As Preferences_TaskList
-    Private PreferencesOpportunityList As Preferences_View
+    ' A Preferences_View (frmAboutImpact.2.vb's constructor) or a Preferences_OpportunityList (024's,
+    ' in frmAboutImpact.Plugin.vb): both are read through GetValue.
+    Private PreferencesOpportunityList As Object
     Private PreferencesReportRuntime As Preferences_View
     Private PreferencesMemory As Preferences_Memory
     Private CurrentTaskName As String

@@ -118,7 +118,7 @@ Public Class frmAboutImpactAdmin
             ' and the grid and label stay as they were.
             Dim mode As Object = GridEXUsers.GetRow.DataRow.item("AppMode")
             Select Case mode
-                Case Is = Gallanex.Common.Utilities.ImpactDesigner.Off
+                Case Is = Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.ByPassed
                     GridEXModules.Enabled = False
                     ' Unbinding clears the modules grid so the previous user's views are not left
                     ' on screen.
@@ -128,12 +128,12 @@ Public Class frmAboutImpactAdmin
                     ' The label sits in the same panel as the modules grid and has to be raised
                     ' above it to be seen.
                     lblAppMode.BringToFront()
-                Case Is = Gallanex.Common.Utilities.ImpactDesigner.Runtime
+                Case Is = Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime
                     GridEXModules.Enabled = True
                     lblAppMode.Text = ""
                     lblAppMode.Visible = False
                     LoadAvailViews()
-                Case Is = Gallanex.Common.Utilities.ImpactDesigner.Design
+                Case Is = Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Designer
                     GridEXModules.Enabled = False
                     GridEXModules.SetDataBinding(Nothing, "")
                     lblAppMode.Text = "In 'Design' mode this user can change all settings. Use the dropdown and set the product mode to 'Runtime' to limit access."
@@ -178,7 +178,7 @@ Public Class frmAboutImpactAdmin
                     Dim dr As DataRow = odsAvailUsers.NewRow
                     dr.Item("UserID") = AvailUser.ContactId
                     dr.Item("UserName") = AvailUser.Name
-                    dr.Item("AppMode") = Gallanex.Common.Utilities.ImpactDesigner.Design
+                    dr.Item("AppMode") = Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Designer
                     odsAvailUsers.Rows.Add(dr)
                     I += 1
                 End If
@@ -221,9 +221,9 @@ Public Class frmAboutImpactAdmin
             col.CompareTarget = Janus.Windows.GridEX.ColumnCompareTarget.Text
             Dim valueList As Janus.Windows.GridEX.GridEXValueListItemCollection
             valueList = col.ValueList
-            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.ImpactDesigner.Off, "ByPassed"))
-            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.ImpactDesigner.Runtime, "Runtime"))
-            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.ImpactDesigner.Design, "Designer"))
+            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.ByPassed, "ByPassed"))
+            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime, "Runtime"))
+            valueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Designer, "Designer"))
 
             ' The table is bound after the value list is set up, so the AppMode column shows its
             ' text labels from the start.

@@ -116,7 +116,7 @@ Partial Public Class frmDesigner
             ' The items are cleared before binding so that the combo shows only the sub-entity
             ' list.
             UiCboDisplayParent.Items.Clear()
-            UiCboDisplayParent.DataSource = CustomSubEntity.GetCustomSubEntities(Me.HostFramework, False, True)
+            UiCboDisplayParent.DataSource = Classes.CustomSubEntity.GetCustomSubEntities(Me.HostFramework, False, True)
             UiCboDisplayParent.DisplayMember = "Displayname"
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsSQL:PopulateEntities")
@@ -188,9 +188,9 @@ Partial Public Class frmDesigner
 				' in the preferences for the current database, not from the combo.
 				If HostTableName = Classes.ACTData.ACTTableName.Group Then
 					If Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch") = "TRUE" Then
-						Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable"))
+						Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable"))
 						If Not EntityManager Is Nothing Then
-							CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, EntityManager, False, False, includeCustomFieldChoosers)
+							Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, EntityManager, False, False, includeCustomFieldChoosers)
 						End If
 					End If
 
@@ -200,9 +200,9 @@ Partial Public Class frmDesigner
 					If Me.UiCboDisplayParent.SelectedIndex <> -1 Then
 						Dim ParentEntity As CustomEntityDescriptor = Me.UiCboDisplayParent.SelectedItem.Value
 						fParent = ParentEntity.Name
-						Dim ParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, fParent)
+						Dim ParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, fParent)
 						If Not ParentEntityManager Is Nothing Then
-							CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, ParentEntityManager, False, False, includeCustomFieldChoosers)
+							Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, ParentEntityManager, False, False, includeCustomFieldChoosers)
 						End If
 					End If
 				End If
@@ -210,16 +210,16 @@ Partial Public Class frmDesigner
                 ' When the parent box is unchecked, an Activity host still gets the extended
                 ' activity table's columns if that entity exists.
                 If EntityName.ToUpper = "ACTIVITY" Then
-                    Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
+                    Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
                     If Not EntityManager Is Nothing Then
-                        CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, EntityManager, False, False, includeCustomFieldChoosers)
+                        Classes.CustomSubEntity.AddColumnsFromFieldDescriptors(HostFramework, GridEx, EntityManager, False, False, includeCustomFieldChoosers)
                     End If
                 End If
             End If
 
             ' The tracking entity is looked up regardless of host, but it is only used below for
             ' the group-host chooser rules.
-            Dim TrackingEntity As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
+            Dim TrackingEntity As CustomSubEntityManager(Of CustomSubEntityGallanex) = Classes.CustomSubEntity.GetEntityManager(HostFramework, "TOOLKITEXTENDED_ACTV")
 
             For Each objCol As Janus.Windows.GridEX.GridEXColumn In GridEx.RootTable.Columns
                 If objCol.Key.ToUpper.Contains("NO USERS") Then

@@ -57,7 +57,7 @@ Partial Public Class frmDesigner
     ''' with RemoveHandler.
     ''' </summary>
     Delegate Sub VirtualModeEventHandler(ByVal sender As frmDesigner, ByVal mode As Boolean)
-    Private Shared Event VirtualModeSwitchEvent As VirtualModeEventHandler
+    Public Shared Event VirtualModeSwitchEvent As VirtualModeEventHandler
 
     Private _VirtualMode As Boolean
     ''' <summary>

@@ -463,7 +463,7 @@ Partial Public Class frmDesignerCal
                 ' installed; otherwise it stays empty and the enabling below still runs.
                 If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, Nothing, oPrefs, Me.AvailViewsDataTable, True, True) Then
 
-                    Me.cboCustomTables.DataSource = CustomSubEntity.GetCustomSubEntities(HostFramework, False, False)
+                    Me.cboCustomTables.DataSource = Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False, False)
                     Me.cboCustomTables.DisplayMember = "Displayname"
                     ' Selecting index 0 raises SelectedIndexChanged, which sets
                     ' drEntityProject and fills the project drop-downs for the first table. An

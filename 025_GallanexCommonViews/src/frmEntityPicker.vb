@@ -67,10 +67,10 @@ Public Class frmEntityPicker
           If usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.RowType = RowType.Record Then
             ' The ID column key repeats the entity name, e.g. EntityName "Contact" gives "Contact
             ' ContactID".
-            Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+            Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
           Else
             If usrViewGenericAll.usrGridExGeneric.GridEX.RowCount > 0 Then
-              Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+              Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
             Else
               Return Nothing
             End If
@@ -114,10 +114,10 @@ Public Class frmEntityPicker
       Else
         If _CompanyList Is Nothing Then
           If usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.RowType = RowType.Record Then
-            Return Gallanex.Common.Classes.Companies.GetCompanyListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+            Return Gallanex.Common.Classes.Companies.GetCompanyListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
           Else
             If usrViewGenericAll.usrGridExGeneric.GridEX.RowCount > 0 Then
-              Return Gallanex.Common.Classes.Companies.GetCompanyListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+              Return Gallanex.Common.Classes.Companies.GetCompanyListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
             Else
               Return Nothing
             End If
@@ -160,10 +160,10 @@ Public Class frmEntityPicker
       Else
         If _GroupList Is Nothing Then
           If usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.RowType = RowType.Record Then
-            Return Gallanex.Common.Classes.Groups.GetGroupListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+            Return Gallanex.Common.Classes.Groups.GetGroupListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
           Else
             If usrViewGenericAll.usrGridExGeneric.GridEX.RowCount > 0 Then
-              Return Gallanex.Common.Classes.Groups.GetGroupListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+              Return Gallanex.Common.Classes.Groups.GetGroupListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
             Else
               Return Nothing
             End If
@@ -206,10 +206,10 @@ Public Class frmEntityPicker
       Else
         If _OpportunityList Is Nothing Then
           If usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.RowType = RowType.Record Then
-            Return Gallanex.Common.Classes.Opportunities.GetOpportunityListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+            Return Gallanex.Common.Classes.Opportunities.GetOpportunityListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
           Else
             If usrViewGenericAll.usrGridExGeneric.GridEX.RowCount > 0 Then
-              Return Gallanex.Common.Classes.Opportunities.GetOpportunityListByIDs(HostFramework, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+              Return Gallanex.Common.Classes.Opportunities.GetOpportunityListByIDs(HostFramework, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
             Else
               Return Nothing
             End If
@@ -252,10 +252,10 @@ Public Class frmEntityPicker
       Else
         If _EntityList Is Nothing Then
           If usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.RowType = RowType.Record Then
-            Return Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, EntityName, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+            Return Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, EntityName, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow.DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
           Else
             If usrViewGenericAll.usrGridExGeneric.GridEX.RowCount > 0 Then
-              Return Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, EntityName, Nothing, CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid))
+              Return Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, EntityName, Nothing, New Guid() {CType(usrViewGenericAll.usrGridExGeneric.GridEX.GetRow(0).DataRow(Me.EntityName & " " & Me.EntityName & "ID"), Guid)})
             Else
               Return Nothing
             End If
@@ -443,6 +443,51 @@ Public Class frmEntityPicker
     End Try
 
 
+  End Sub
+
+  Private ApplicationMode As GallanexEnumorators.ApplicationMode
+
+  ' Shown when the pick attaches to the record (TrackActivityIntoProject reads it: unticked, it
+  ' turns activity tracking off for the database). No folder's designer holds it; it sits beside
+  ' "Remember Filters".
+  Public chkAttachToRecord As New System.Windows.Forms.CheckBox
+
+  ''' <summary>
+  ''' The picker as above, for the callers that also pass whether the pick attaches to the record
+  ''' and the application mode (kept, as the other pickers keep it). Attaching shows the hidden
+  ''' Unattach button, which ends the dialog with Abort, and the attach-to-record box.
+  ''' </summary>
+  Public Sub New(ByVal HostApplication As Object, ByVal HostFramework As ActFramework,
+                 ByVal ACTTableName As ACTTableName, ByVal EntityName As String,
+                 ByVal PreferencesDIT As Preferences_Impact, ByVal SelectMultiples As Boolean,
+                 ByVal HostApplicationType As Utilities.GallanexEnumorators.HostApplicationType,
+                 ByVal AttachToRecord As Boolean, ByVal ApplicationMode As GallanexEnumorators.ApplicationMode)
+    Me.New(HostApplication, HostFramework, ACTTableName, EntityName, PreferencesDIT, SelectMultiples, HostApplicationType)
+    Me.ApplicationMode = ApplicationMode
+    Me.ubBtnUnAttach.Visible = AttachToRecord
+    Me.chkAttachToRecord.AutoSize = True
+    Me.chkAttachToRecord.Checked = True
+    Me.chkAttachToRecord.Location = New System.Drawing.Point(400, 14)
+    Me.chkAttachToRecord.Name = "chkAttachToRecord"
+    Me.chkAttachToRecord.Text = "Attach to record"
+    Me.chkAttachToRecord.Visible = AttachToRecord
+    Me.Panel1.Controls.Add(Me.chkAttachToRecord)
+  End Sub
+
+  ''' <summary>
+  ''' Called once the caller has read the selection: detaches the form from usrViewGeneric's
+  ''' shared double-click event (which would keep it alive) and frees the list view.
+  ''' </summary>
+  Public Sub cleanupMemory()
+    Try
+      RemoveHandler usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+      If Me.usrViewGenericAll IsNot Nothing Then
+        Me.usrViewGenericAll.Dispose()
+        Me.usrViewGenericAll = Nothing
+      End If
+    Catch Ex As Exception
+      LogError.Write(Ex, "cleanupMemory")
+    End Try
   End Sub
 
 

@@ -18,6 +18,15 @@ Public Class frmNewFileName
     End Sub
 
     ''' <summary>
+    ''' The name typed, untrimmed (the member 023's copy of this form gives its callers).
+    ''' </summary>
+    Public ReadOnly Property GetFileName() As String
+        Get
+            Return Me.txtLayoutName.Text
+        End Get
+    End Property
+
+    ''' <summary>
     ''' FilePath is joined to the trimmed name without a separator, so it must end with one; e.g.
     ''' C:\L\ and Sales give C:\L\Sales.Layout.
     ''' </summary>

@@ -419,7 +419,7 @@ Public Class frmRulesTLP
                     cmbFields.SelectedIndex = -1
                 Else
                     For Each o As Object In cmbFields.Items
-                        If CType(CType(o, Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn).Key Is mActiveCondition.Column.Key Then
+                        If CType(CType(o, Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn).Key Is mActiveCondition.Column.Key Then
                             cmbFields.SelectedItem = o
                             Exit For
                         End If

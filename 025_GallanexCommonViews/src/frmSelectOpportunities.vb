@@ -35,7 +35,19 @@ Public Class frmSelectOpportunities
     ''' <summary>
     ''' This must be set before the form loads, because Load reads it only once.
     ''' </summary>
-    Public WriteOnly Property SelectedOpportuinities() As OpportunityList
+    Public Property SelectedOpportuinities() As OpportunityList
+        Get
+            ' After OK: the opportunities of the selected grid's rows (joined from 023's copy of this
+            ' form, whose callers read the selection back).
+            Dim idArray(odtOppsTableSelected.Rows.Count - 1) As Guid
+            Dim idx As Integer
+            For Each oDr As DataRow In odtOppsTableSelected.Rows
+                idArray(idx) = New Guid(oDr("ID").ToString())
+                idx += 1
+            Next
+            _OpportunityList = Gallanex.Common.Classes.Opportunities.GetOpportunityListByGuids(HostFramework, idArray)
+            Return _OpportunityList
+        End Get
         Set(ByVal value As OpportunityList)
             _OpportunityList = value
         End Set

@@ -29,7 +29,7 @@ Public Class frmSetBuilder
     Private Sub uiBtnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnMoveUp.Click
         Try
             Dim id As Integer = Me.lbSelected.SelectedIndex
-            Dim item As Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Objects.ObjectNamed)
+            Dim item As Classes.Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Classes.Objects.ObjectNamed)
             Me.lbSelected.Items.Remove(item)
             ' Relies on Move Up being disabled at index 0; otherwise Insert(-1) throws and is only
             ' logged.
@@ -43,7 +43,7 @@ Public Class frmSetBuilder
     Private Sub uiBtnMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnMoveDown.Click
         Try
             Dim id As Integer = Me.lbSelected.SelectedIndex
-            Dim item As Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Objects.ObjectNamed)
+            Dim item As Classes.Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Classes.Objects.ObjectNamed)
             Me.lbSelected.Items.Remove(item)
             ' Relies on Move Down being disabled on the last row. After the Remove, id + 1 is past
             ' the end and Insert throws.
@@ -82,7 +82,7 @@ Public Class frmSetBuilder
         Try
             Dim index As Integer = Me.lbAvail.SelectedIndex
             If Me.lbAvail.SelectedIndex = -1 Then Exit Sub
-            Dim item As Objects.ObjectNamed = CType(Me.lbAvail.SelectedItem, Objects.ObjectNamed)
+            Dim item As Classes.Objects.ObjectNamed = CType(Me.lbAvail.SelectedItem, Classes.Objects.ObjectNamed)
             Me.lbSelected.Items.Add(item)
             Me.lbAvail.Items.Remove(item)
             Me.lbSelected.SelectedIndex = Me.lbSelected.Items.Count - 1
@@ -108,7 +108,7 @@ Public Class frmSetBuilder
 
             Dim index As Integer = Me.lbSelected.SelectedIndex
             If Me.lbSelected.SelectedIndex = -1 Then Exit Sub
-            Dim item As Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Objects.ObjectNamed)
+            Dim item As Classes.Objects.ObjectNamed = CType(Me.lbSelected.SelectedItem, Classes.Objects.ObjectNamed)
             ' Returned items go to the end of lbAvail, not back to their earlier position.
             Me.lbAvail.Items.Add(item)
             Me.lbSelected.Items.Remove(item)
@@ -136,7 +136,7 @@ Public Class frmSetBuilder
     Public Function GetGuidString() As String
 
         Dim resp As String = String.Empty
-        For Each item As Objects.ObjectNamed In Me.lbSelected.Items
+        For Each item As Classes.Objects.ObjectNamed In Me.lbSelected.Items
             ' Every ID gets a trailing "|", so IDs 5 and 9 give "5|9|". An empty selected list
             ' returns an empty string, and the order follows lbSelected.
             resp &= CType(item.Value, DataRow)("ID").ToString & "|"

@@ -281,7 +281,7 @@ Partial Public Class usrGridEXActivities
                             EditStyle = Classes.Activities.EditStyle.ACT
                         End If
                         If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                            EditStyle = Classes.Activities.EditStyle.Gallanex
+                            EditStyle = Classes.Activities.EditStyle.Impact
                         End If
 
                         ' The list is refreshed only when the dialog returns OK. ArrayList mode
@@ -824,7 +824,7 @@ Partial Public Class usrGridEXActivities
                             EditStyle = Classes.Activities.EditStyle.ACT
                         End If
                         If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                            EditStyle = Classes.Activities.EditStyle.Gallanex
+                            EditStyle = Classes.Activities.EditStyle.Impact
                         End If
 
                         If Gallanex.Common.Classes.Activities.ClearActivity(Me.HostApplication, Me.HostFramework, activity, Nothing, EditStyle) = Windows.Forms.DialogResult.OK Then
@@ -908,14 +908,14 @@ Partial Public Class usrGridEXActivities
                         EditStyle = Classes.Activities.EditStyle.ACT
                     End If
                     If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                        EditStyle = Classes.Activities.EditStyle.Gallanex
+                        EditStyle = Classes.Activities.EditStyle.Impact
                     End If
                     Dim CustomSubEntityExtendedActivity As CustomSubEntityManager(Of CustomSubEntityGallanex)
                     Dim CustomSubEntityRelationData As CustomSubEntityManager(Of CustomSubEntityGallanex)
                     ' Both extended-entity managers are fetched on each double-click and passed to
                     ' EditActivity.
-                    CustomSubEntityExtendedActivity = CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
-                    CustomSubEntityRelationData = CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+                    CustomSubEntityExtendedActivity = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+                    CustomSubEntityRelationData = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
                     Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.UsrViewTaskList.EntityDataMode, activity, False, EditStyle, CustomSubEntityExtendedActivity, CustomSubEntityRelationData)
                 End If
                 Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
@@ -947,8 +947,8 @@ Partial Public Class usrGridEXActivities
 
             Dim CustomSubEntityExtendedActivity As CustomSubEntityManager(Of CustomSubEntityGallanex)
             Dim CustomSubEntityRelationData As CustomSubEntityManager(Of CustomSubEntityGallanex)
-            CustomSubEntityExtendedActivity = CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
-            CustomSubEntityRelationData = CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+            CustomSubEntityExtendedActivity = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            CustomSubEntityRelationData = Classes.CustomSubEntity.GetEntityManager(Me.HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
             Dim CustomSubEntityGallanexExtendedActivity As CustomSubEntityGallanex
             CustomSubEntityGallanexExtendedActivity = Gallanex.Common.Classes.CustomSubEntityRelations.setActivityExtenedEntity(Me.HostApplication, Me.HostFramework, Me.UsrViewTaskList.EntityDataMode, ACTActivity, CustomSubEntityExtendedActivity, CustomSubEntityRelationData)
 

@@ -46,7 +46,7 @@ Partial Public Class usrViewGeneric
                         If Me._EntityManagerProject Is Nothing Then
                             ' When no descriptor is found, nothing is cached, so every later read
                             ' repeats the lookup and returns Nothing.
-                            Dim customEntityDescriptor As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, stableentity)
+                            Dim customEntityDescriptor As CustomEntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, stableentity)
                             If customEntityDescriptor IsNot Nothing Then
                                 Me._EntityManagerProject = Me.HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(customEntityDescriptor)
                             End If
@@ -481,7 +481,7 @@ Partial Public Class usrViewGeneric
                 Return
             End If
 
-            Me.EntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName)
+            Me.EntityDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName)
             If Me.EntityDescriptor IsNot Nothing Then
                 Me.EntityManager = Me.HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(Me.EntityDescriptor)
             End If

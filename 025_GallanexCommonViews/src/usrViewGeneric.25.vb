@@ -60,7 +60,7 @@ Partial Public Class usrViewGeneric
             ' The reload happens before the Nothing check. Even a call without an item rebuilds
             ' EntityList and replaces EntityBindingSource when the binding source is empty.
             If EntityBindingSource.Count = 0 Then
-                EntityList = CustomSubEntity.GetEntityList(EntityManager, Nothing, Nothing)
+                EntityList = Classes.CustomSubEntity.GetEntityList(EntityManager, Nothing, Nothing)
                 EntityBindingSource = New BindingSource
                 EntityBindingSource.DataSource = EntityList
             End If
@@ -135,20 +135,20 @@ Partial Public Class usrViewGeneric
                         Dim ParentEntityID As New Guid
                         Dim cMutableEntityFieldDescriptor As CustomEntityFieldDescriptor
 
-                        cMutableEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
+                        cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
                         ' A Nothing value converts to a Nothing string, which VB compares equal to
                         ' String.Empty. An item without ParentEntityName therefore skips the
                         ' parent lookup and passes Nothing for both parent arguments.
                         sParentEntityName = CType(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem), String)
                         If sParentEntityName <> String.Empty Then
-                            cMutableEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
+                            cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
                             ' New Guid throws on text that is not in a GUID format. The outer
                             ' Catch logs it and no edit form opens.
                             ParentEntityID = New Guid(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem).ToString)
 
-                            cParentSubEntityManager = CustomSubEntity.GetEntityManager(HostFramework, sParentEntityName)
+                            cParentSubEntityManager = Classes.CustomSubEntity.GetEntityManager(HostFramework, sParentEntityName)
                             If cParentSubEntityManager IsNot Nothing Then
-                                cParentSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(ParentEntityID, cParentSubEntityManager)
+                                cParentSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ParentEntityID, cParentSubEntityManager)
                             End If
                         End If
 
@@ -181,7 +181,7 @@ Partial Public Class usrViewGeneric
 
                                 AddHandler frm.FormClosed, AddressOf frmSubEntityItemEdit_FormClosed
 
-                                intReturn = CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, False, DetailsLayoutFileName, frm)
+                                intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, False, DetailsLayoutFileName, frm)
                                 ' The window is tracked only after SubEntityItemEdit returns.
                                 ' IsfrmSubEntityItemEditOpen and ClosefrmSubEntityItemEdit search
                                 ' this list and skip disposed entries, which stay in it.
@@ -213,7 +213,7 @@ Partial Public Class usrViewGeneric
                                 AddHandler Classes.frmSubEntityItemEditGallanex.EventFormClose, RefreshEditFormListEventHandler
                             End If
 
-                            intReturn = CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, bMultiMonitor, DetailsLayoutFileName, frmSubEntityItemEditGallanex)
+                            intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, bMultiMonitor, DetailsLayoutFileName, frmSubEntityItemEditGallanex)
 
                             If intReturn = DialogResult.OK Or intReturn = DialogResult.Yes Then
                                 Application.DoEvents()
@@ -221,7 +221,7 @@ Partial Public Class usrViewGeneric
                                 ' The item is reloaded from the manager instead of reusing the
                                 ' passed instance, so AfterEdit and the LastModified comparison
                                 ' see the saved state.
-                                cSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.ID, EntityManager)
+                                cSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.ID, EntityManager)
                                 cea = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
 
                                 'raise the AfterEdit event
@@ -395,7 +395,7 @@ Partial Public Class usrViewGeneric
                     ' Activity notifications are suspended around the bulk change and resumed only
                     ' after RefreshList. Opportunities are changed without suspending.
                     HostFramework.Activities.SuspendNotification()
-                    Classes.Activities.ChangeActivities(HostFramework, GetActivityListSelected(True), String.Empty)
+                    Classes.Activities.ChangeActivities(HostApplication, HostFramework, GetActivityListSelected(True), String.Empty)
                     RefreshList()
                     HostFramework.Activities.ResumeNotification()
                 Case ACTData.ACTTableName.Opportunity
@@ -474,7 +474,7 @@ Partial Public Class usrViewGeneric
 
             'if the deletion has not been canceled
             If e.Cancel = False Then
-                SubItemDelete = CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cSubEntity)
+                SubItemDelete = Classes.CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cSubEntity)
             Else
                 'the deletion process was canceled
                 SubItemDelete = False
@@ -629,7 +629,7 @@ Partial Public Class usrViewGeneric
                 ' through EntityBindingSource therefore cannot shift the list being walked, and a
                 ' record that is already gone yields Nothing and is skipped.
                 For Each ID As Guid In aryIDList
-                    cCustomSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(ID, EntityManager)
+                    cCustomSubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ID, EntityManager)
 
                     'custom entity is deletable
                     If cCustomSubEntity IsNot Nothing Then
@@ -642,7 +642,7 @@ Partial Public Class usrViewGeneric
 
                         'if the deletion has not been canceled
                         If eat.Cancel = False Then
-                            blnResult = CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cCustomSubEntity)
+                            blnResult = Classes.CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cCustomSubEntity)
                             ' This is set after any delete attempt, so the list is refreshed once
                             ' after the loop rather than once per record.
                             NeedtoRefresh = True

@@ -76,7 +76,7 @@ Partial Public Class usrViewGeneric
                     If ee.Cancel Then Exit Sub
                     Dim NewCustomSubEntity As CustomSubEntityGallanex = Nothing
                     Try
-                        NewCustomSubEntity = CustomSubEntity.SubEntityItemDuplicate(HostApplication, HostFramework, CurrentCustomSubEntity, EntityBindingSource, EntityManager, Preferences, PreferencesEntity, ShowDuplicatePattern, RuntimeMode)
+                        NewCustomSubEntity = Classes.CustomSubEntity.SubEntityItemDuplicate(HostApplication, HostFramework, CurrentCustomSubEntity, EntityBindingSource, EntityManager, Preferences, PreferencesEntity, ShowDuplicatePattern, RuntimeMode)
                         ' A Nothing result ends the method without raising any after-events or
                         ' refreshing.
                         If NewCustomSubEntity Is Nothing Then Exit Sub

@@ -149,8 +149,8 @@ Partial Public Class usrViewGeneric
                 ' A null sub-entity ends the merge here, and the outer handler logs it under
                 ' "MergeDocument".
                 If oSelectedSubEntity Is Nothing Then Throw New Gallanex.Common.Classes.ExceptionCustom.ACTCustomException("OpenDialogPrint: CurrentSubEntityItem returned nothing")
-                oSelectedEntityItem = CustomSubEntity.GetParentEntityItem(HostFramework, oSelectedSubEntity, EntityManager) 'Property
-                oSelectedEntityManager = CustomSubEntity.GetParentEntityManager(HostFramework, oSelectedSubEntity, EntityManager) 'Property Manager
+                oSelectedEntityItem = Classes.CustomSubEntity.GetParentEntityItem(HostFramework, oSelectedSubEntity, EntityManager) 'Property
+                oSelectedEntityManager = Classes.CustomSubEntity.GetParentEntityManager(HostFramework, oSelectedSubEntity, EntityManager) 'Property Manager
                 ' Sub-entity rows have no contact of their own, so the host's current contact,
                 ' company, group and opportunity serve as the merge context.
                 oContact = HostApplication.ApplicationState.CurrentContact
@@ -375,7 +375,7 @@ Partial Public Class usrViewGeneric
       If NewPostion <= usrGridExGeneric.GridEX.RowCount Then
         ' The field is found by its alias. If no field has that alias, neither the grid nor the
         ' record changes.
-        Dim Field As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
+        Dim Field As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
         Dim oItem As CustomSubEntityGallanex = GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow())
         If Not Field Is Nothing Then
           ' The grid cell and the stored record get the same new position, so the list order shows
@@ -401,7 +401,7 @@ Partial Public Class usrViewGeneric
       ' while position 5 becomes 6 and fails the check, so nothing moves.
       NewPostion = usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) + 1
       If NewPostion <= usrGridExGeneric.GridEX.RowCount Then
-        Dim Field As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
+        Dim Field As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
         Dim oItem As CustomSubEntityGallanex = GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow())
         If Not Field Is Nothing Then
           usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) = NewPostion

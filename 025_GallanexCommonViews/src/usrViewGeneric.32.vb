@@ -15,6 +15,7 @@ Imports Act.UI.Core
 Imports Janus.Windows.UI
 Imports Janus.Windows.UI.CommandBars
 Imports Janus.Windows.GridEX
+Imports InheritableBoolean = Janus.Windows.UI.InheritableBoolean
 
 Imports Act.UI
 

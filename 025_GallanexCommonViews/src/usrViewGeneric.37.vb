@@ -105,11 +105,11 @@ Partial Public Class usrViewGeneric
                 End If
             ElseIf FieldValue.ToUpper.IndexOf("WWW") <> -1 Then
                 If IO.File.Exists(FieldValue) OrElse IO.Directory.Exists(FieldValue) Then
-                    Process.Start(FieldValue)
+                    System.Diagnostics.Process.Start(FieldValue)
                 Else
                     Dim WebAddress As Uri = GetWebAddress(FieldValue)
                     If WebAddress IsNot Nothing Then
-                        Process.Start(WebAddress.AbsoluteUri)
+                        System.Diagnostics.Process.Start(WebAddress.AbsoluteUri)
                     End If
                 End If
             ElseIf FieldValue.IndexOf("@") <> -1 Then
@@ -126,17 +126,17 @@ Partial Public Class usrViewGeneric
                         End If
                     Else
                         FieldValue = "mailto:" + FieldValue
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     End If
                 Else
                     FieldValue = "mailto:" + FieldValue
-                    Process.Start(FieldValue)
+                    System.Diagnostics.Process.Start(FieldValue)
                 End If
 
 
             ElseIf e.Column.DataMember.StartsWith("CONTACT ") Then
                 If IO.File.Exists(FieldValue) Then
-                    Process.Start(FieldValue)
+                    System.Diagnostics.Process.Start(FieldValue)
                 Else
                     Select Case HostTableName
                         Case ACTData.ACTTableName.Contacts, ACTData.ACTTableName.CustomSubEntities, ACTData.ACTTableName.Globals, ACTData.ACTTableName.Others
@@ -181,7 +181,7 @@ Partial Public Class usrViewGeneric
 
                 If e.Column.DataMember.StartsWith("COMPANY ") Then
                     If IO.File.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     Else
                         Select Case HostTableName
                             Case ACTData.ACTTableName.Contacts, ACTData.ACTTableName.CustomSubEntities, ACTData.ACTTableName.Globals, ACTData.ACTTableName.Others
@@ -240,7 +240,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf e.Column.DataMember.StartsWith("GROUP ") Then
                     If IO.File.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     Else
                         Select Case HostTableName
                             Case ACTData.ACTTableName.Contacts, ACTData.ACTTableName.CustomSubEntities, ACTData.ACTTableName.Globals, ACTData.ACTTableName.Others
@@ -286,7 +286,7 @@ Partial Public Class usrViewGeneric
                         LookupContacts(True, False, False)
                     Else
                         If IO.File.Exists(FieldValue) Then
-                            Process.Start(FieldValue)
+                            System.Diagnostics.Process.Start(FieldValue)
                         Else
                             Select Case HostTableName
                                 Case ACTData.ACTTableName.Contacts, ACTData.ACTTableName.CustomSubEntities, ACTData.ACTTableName.Globals, ACTData.ACTTableName.Others
@@ -340,7 +340,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf e.Column.DataMember.StartsWith("ACTIVITY ") Then
                     If IO.File.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     Else
                         Select Case HostTableName
                             Case ACTData.ACTTableName.Contacts, ACTData.ACTTableName.CustomSubEntities, ACTData.ACTTableName.Globals, ACTData.ACTTableName.Others
@@ -359,7 +359,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf (EntityName + " ParentEntityName").ToUpper = e.Column.DataMember.ToUpper Or Not (e.Column.DataMember.Substring(0, e.Column.DataMember.ToUpper.IndexOf(" ")).ToUpper = EntityName.ToUpper) Then
                     If IO.File.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     Else
                         Dim CustomSub As CustomSubEntityGallanex = GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow)
                         If CustomSub IsNot Nothing Then
@@ -396,9 +396,9 @@ Partial Public Class usrViewGeneric
 
                 Else
                     If IO.File.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     ElseIf IO.Directory.Exists(FieldValue) Then
-                        Process.Start(FieldValue)
+                        System.Diagnostics.Process.Start(FieldValue)
                     Else
                         ' This matches the first contact whose full name contains the text.
                         ' Without a match, the row's own sub-entity opens for editing and the list

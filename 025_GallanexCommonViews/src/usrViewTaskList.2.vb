@@ -349,19 +349,19 @@ Partial Public Class UsrViewTaskList
 	Dim isLoggingOff As Boolean = False
 	Dim DuplicateDeletePending As Boolean
 
-	Dim oDSTasksColorsRules As New Rules
-	Dim oDSTasksPriorities As New Rules
-	Dim oDSTasksTypes As New Rules
+	Friend oDSTasksColorsRules As New Rules
+	Friend oDSTasksPriorities As New Rules
+	Friend oDSTasksTypes As New Rules
 	Dim oDSTasksDates As New Rules
-	Dim oDSTasksAvailUsers As New Rules
-	Dim oDSTasksOptions As New Rules
+	Friend oDSTasksAvailUsers As New Rules
+	Friend oDSTasksOptions As New Rules
 
 	Friend odsTypesEditForms As New Rules
 	Dim odsTypesProjects As New Rules
 
 	Public dtGridExChild As New DataTable("GridEXChild")
 
-	Dim AryActivities As New ArrayList
+	Friend AryActivities As New ArrayList
 
 	Dim docToPrint As New PrintDocument
 	Dim RTFTextBox As New RichTextBox

@@ -160,7 +160,7 @@ Partial Public Class UsrViewTaskList
             colACT.ShowInFieldChooser = False
             childTable.Columns.Add(colACT)
 
-            Contacts.AddColumnsFromFieldDescriptors(HostFramework, usrGridEXActivities.GridExActivities, False, False)
+            Classes.Contacts.AddColumnsFromFieldDescriptors(HostFramework, usrGridEXActivities.GridExActivities, False, False)
             ' Headers are not repeated on the root. The child table shows its own header once.
             mGrid.RepeatHeaders = Janus.Windows.GridEX.InheritableBoolean.False
 

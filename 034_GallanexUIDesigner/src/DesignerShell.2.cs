@@ -17,6 +17,7 @@ using Act.Framework;
 using Act.Framework.CustomEntities;
 using CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity;
 using Janus.Windows.GridEX;
+using Host;
 
 namespace Gallanex.UI.Designer
 {
@@ -705,8 +706,8 @@ namespace Gallanex.UI.Designer
                     System.Diagnostics.Process.Start("http://www.toolkit-help.example/Help.aspx");
                     break;
                 case "mnuHelpAbout":
-                    Form frmAbout = new frmAbout(DesignerPreferences);
-                    frmAbout.ShowDialog();
+                    Form frmAboutForm = new frmAbout(DesignerPreferences);
+                    frmAboutForm.ShowDialog();
                     break;
             }
         }

@@ -8,3 +8,7 @@ namespace Gallanex.Common.Toolkit.Util { }
 namespace DevExpress.Tutorials.Scheduling { }
 namespace Act.Framework.Security { }
 namespace Host { }
+// The same for 033's CustomPropertyManager and MyTopLevelComponent (built here).
+namespace Gallanex.Common.Classes.Enumerations { }
+namespace Host.Services { }
+namespace Gallanex.UI.Designer.Compiler { }

@@ -417,7 +417,8 @@ Public Class ContactUIManager
                 Case Else
                     Dim fscls_Filepath As String = CType(oSender, Menu).Tag.ToString
 
-                    Dim mdoc As New MergeDocuments(HostFramework, HostApplication.ApplicationState.CurrentContact)
+                    Dim mdoc As New MergeDocuments(HostApplication, HostFramework, HostApplication.ApplicationState.CurrentContact)
+                    Dim prefs As New PreferencesDataSet(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "\Gallanex.Common.DocEngine\")
                     Dim preview As String = String.Empty
                     Dim returnhtml As Boolean = False
                     Dim loutputhtml As Boolean = False
@@ -430,9 +431,9 @@ Public Class ContactUIManager
                     ltemplatename = ltemplatename.Substring(0, ltemplatename.LastIndexOf("."))
                     ' The template is merged into the temp folder with a ".HTM" extension, and the
                     ' message body is then extracted from that HTML.
-                    Dim messagebody As String = CType(mdoc.GetMessageBodyFromHTML(mdoc.MergeTemplate(HostFramework, fscls_Filepath, Path.GetTempPath, ltemplatename, text)), String)
+                    Dim messagebody As String = CType(mdoc.GetMessageBodyFromHTML(mdoc.MergeTemplate(fscls_Filepath, Path.GetTempPath, ltemplatename, text, prefs, True), prefs), String)
 
-                    Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, messagebody, mdoc.EmailSubjectLine, True, False, False, Nothing, True)
+                    Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, messagebody, mdoc.EmailSubjectLine(prefs), True, False, False, Nothing, True)
 
                     mdoc.ProgressBarClose()
                     mdoc.Dispose(True)

@@ -416,7 +416,7 @@ Partial Public Class ImpactforACT
                 If HasField = True Then
                     ' A result of -1 leaves the colour as it is, 0 marks a formula result field,
                     ' and 1 marks a field used by a formula.
-                    Dim BackColorStatus As Integer = Math_GetFieldCalculationType(FieldName)
+                    Dim BackColorStatus As Integer = Gallanex.Common.Classes.Math.GetContactFieldCalculationType(HostApplication, HostFramework, oDSMathFunctions, FieldName)
 
                     For Each childctrl As Control In ctrl.Controls
                         Select Case BackColorStatus

@@ -225,7 +225,7 @@ exitsub:
         Try
             ' This reads the first process matching ACTProcessName. If no such process exists, the
             ' index fails and the outer handler logs it.
-            CurrentMemoryUsage = Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64
+            CurrentMemoryUsage = System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64
 
             ' BaseLineMemoryUsage is the highest working set seen so far, in bytes. It is only
             ' ever raised here, so the level graphic is relative to that peak and not to any fixed

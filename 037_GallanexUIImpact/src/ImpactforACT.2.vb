@@ -266,23 +266,23 @@ Partial Public Class ImpactforACT
 
       If UsrViewCalendar Is Nothing OrElse UsrViewCalendar.IsDisposed Then
         'BE24245
-        Dim oScheduleMode As Views.UsrViewCalendar.ScheduleMode = Views.UsrViewCalendar.ScheduleMode.Day
+        Dim oScheduleMode As Views.UsrViewCalendar.ScheduleMode = Views.UsrViewCalendar.ScheduleMode.DayView
         ' This maps the host calendar's current mode onto the view's mode. Any other host mode
         ' keeps the Day default set just above.
         Select Case HostApplication.UIActivityManager.GetCalendarView.ViewMode
           Case CalendarViewMode.Day
-            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.Day
+            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.DayView
           Case CalendarViewMode.Month
-            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.Month
+            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.MonthView
           Case CalendarViewMode.Week
-            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.Week
+            oScheduleMode = Views.UsrViewCalendar.ScheduleMode.WeekView
           Case CalendarViewMode.WorkWeek
             oScheduleMode = Views.UsrViewCalendar.ScheduleMode.WorkWeek
         End Select
         UsrViewCalendar = New Views.UsrViewCalendar(HostApplication, HostFramework, GallanexEnumorators.EntityViewMode.ViewOnly, GallanexEnumorators.EntityTabMode.Linked, oScheduleMode)
         ' The handler is attached only to a newly built view, so each instance gets one
         ' subscription.
-        AddHandler UsrViewCalendar.MasterSwitchChanged, AddressOf ContactUIManager.SetMasterSwitch_Click
+        AddHandler UsrViewCalendar.MasterSwitchChanged, AddressOf MasterSwitchChanged
         UsrViewCalendar.Name = "UsrViewCalendar"
         UsrViewCalendar.Dock = System.Windows.Forms.DockStyle.Fill
       End If
@@ -304,7 +304,7 @@ Partial Public Class ImpactforACT
 
       If UsrViewTaskList Is Nothing OrElse UsrViewTaskList.IsDisposed Then
         UsrViewTaskList = New Views.UsrViewTaskList(HostApplication, HostFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, String.Empty)
-        AddHandler UsrViewTaskList.MasterSwitchChanged, AddressOf ContactUIManager.SetMasterSwitch_Click
+        AddHandler UsrViewTaskList.MasterSwitchChanged, AddressOf MasterSwitchChanged
         UsrViewTaskList.Name = "UsrViewTaskList"
         UsrViewTaskList.Dock = System.Windows.Forms.DockStyle.Fill
       End If

@@ -120,7 +120,7 @@ Partial Public Class ImpactforACT
                             End If
                         End If
                     Catch ex As Exception
-                        LogError.Write(ex)
+                        LogError.Write(ex, "AfterLogon")
                         ' A failure while reading the users file also denies access and skips the
                         ' rest of logon.
                         Exit Sub
@@ -137,7 +137,7 @@ Partial Public Class ImpactforACT
             CustomViewsAddTabsGroupDetails = True
             CustomViewsAddTabsOppotyunityDetails = True
             Try
-                GallanexEnumorators.CreateDefaultPickLists(HostFramework)
+                Gallanex.Common.Classes.CustomSubEntity.CreateDefaultPickLists(HostFramework)
             Catch Ex As Exception
                 LogError.Write(Ex, "AfterLogon:CreateDefaultPickLists")
             End Try
@@ -145,7 +145,7 @@ Partial Public Class ImpactforACT
                 ' The schema is updated only when the MasterSwitch preference reads TRUE,
                 ' case-insensitively.
                 If Preferences.GetValue("MasterSwitch").ToString.ToUpper = "TRUE" Then
-                    DataSchema.UpdateSchema(HostFramework)
+                    DataSchema.UpdateSchema(HostFramework, True)
                 End If
             Catch Ex As Exception
                 LogError.Write(Ex, "AfterLogon:UpdateSchema")

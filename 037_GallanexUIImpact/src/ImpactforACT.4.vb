@@ -384,15 +384,15 @@ Partial Public Class ImpactforACT
 
                 Case CalendarViewMode.Day
 
-                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.Day, True)
+                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.DayView, True)
 
                 Case CalendarViewMode.Month
 
-                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.Month, True)
+                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.MonthView, True)
 
                 Case CalendarViewMode.Week
 
-                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.Week, True)
+                    UsrViewCalendar.setScheduleMode(Gallanex.Common.Views.UsrViewCalendar.ScheduleMode.WeekView, True)
 
                 Case CalendarViewMode.WorkWeek
 
@@ -488,14 +488,14 @@ Partial Public Class ImpactforACT
 
             If UsrViewCalendar IsNot Nothing Then
                 Dim UsrViewCalendarActivity As DataSet = Nothing
-                UsrViewCalendarActivity = Activities.LoadActivityTypesFromXML(HostFramework, PreferencesCalendar.xmlFileNameCalendarTypesEditForm, True)
+                UsrViewCalendarActivity = Activities.LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, True)
                 Dim style As Activities.EditStyle
                 ' The dialog style comes from the activity-type XML, looked up by the name of
                 ' activity type 1.
                 style = Activities.GetEditStyle(UsrViewCalendarActivity, HostFramework.Activities.GetActivityType(1).Name)
                 ' The new-form day and week modes always use the custom dialog, whatever the XML
                 ' says.
-                If UsrViewCalendar.EntityViewMode = EntityViewMode.CalendarViewDay_NewForm Or UsrViewCalendar.EntityViewMode = EntityViewMode.CalendarViewWeek_NewForm Then style = Activities.EditStyle.Custom
+                If UsrViewCalendar.EntityViewMode = EntityViewMode.CalendarViewDay_NewForm Or UsrViewCalendar.EntityViewMode = EntityViewMode.CalendarViewWeek_NewForm Then style = Activities.EditStyle.Impact
 
                 ' Holding Ctrl+Alt forces the host dialog and overrides both rules above, so it
                 ' must stay after them.

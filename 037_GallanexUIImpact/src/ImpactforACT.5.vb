@@ -82,20 +82,20 @@ Implements IPlugin
 			If Not Me.UsrViewCalendar Is Nothing Then
 				Dim odsType As DataSet = Nothing
 				Dim EditStyle As Activities.EditStyle
-				odsType = LoadActivityTypesFromXML(HostFramework, PreferencesCalendar.xmlFileNameCalendarTypesEditForm, True)
+				odsType = LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, True)
 				' The edit style for activity type index 0 is read from the calendar's edit-form
 				' type file. That type is the one this command schedules.
 				EditStyle = GetEditStyle(odsType, HostFramework.Activities.GetActivityType(0).Name)
 				' In the type-by-date and user-by-date calendar modes the appointment form is
 				' always used, whatever the activity type file says.
 				If Me.UsrViewCalendar.EntityViewMode = GallanexEnumorators.EntityViewMode.TypeXDateView Or Me.UsrViewCalendar.EntityViewMode = GallanexEnumorators.EntityViewMode.UserXDateView Then
-					EditStyle = EditStyle.AppointmentForm
+					EditStyle = EditStyle.Impact
 				End If
 				' Ctrl+Alt held at click time forces the host's standard dialog. The check comes
 				' after the view-mode override, so it wins over both the XML setting and the
 				' calendar mode.
-				If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then EditStyle = EditStyle.StandardForm
-				If EditStyle = EditStyle.StandardForm Then
+				If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then EditStyle = EditStyle.ACT
+				If EditStyle = EditStyle.ACT Then
 
 					' The host dialog gets the selected contacts only when the plug-in contact
 					' list exists and is the host's current view. Otherwise it opens with no
@@ -150,14 +150,14 @@ Implements IPlugin
 			If Not Me.UsrViewCalendar Is Nothing Then
 				Dim odsType As DataSet = Nothing
 				Dim EditStyle As Activities.EditStyle
-				odsType = LoadActivityTypesFromXML(HostFramework, PreferencesCalendar.xmlFileNameCalendarTypesEditForm, True)
+				odsType = LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, True)
 				' Same edit-style lookup as the call command, keyed on activity type index 2.
 				EditStyle = GetEditStyle(odsType, HostFramework.Activities.GetActivityType(2).Name)
 				If Me.UsrViewCalendar.EntityViewMode = GallanexEnumorators.EntityViewMode.TypeXDateView Or Me.UsrViewCalendar.EntityViewMode = GallanexEnumorators.EntityViewMode.UserXDateView Then
-					EditStyle = EditStyle.AppointmentForm
+					EditStyle = EditStyle.Impact
 				End If
-				If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then EditStyle = EditStyle.StandardForm
-				If EditStyle = EditStyle.StandardForm Then
+				If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then EditStyle = EditStyle.ACT
+				If EditStyle = EditStyle.ACT Then
 					If (Not Me.usrViewContactList Is Nothing And HostApplication.CurrentViewName = "Act.UI.IContactListView") Then
 						Dim odsContacts As ContactList = usrViewContactList.GetContactListSelected()
 						Me.HostApplication.UIActivityManager.ScheduleNewActivity(Me.HostFramework.Activities.GetActivityType(2), odsContacts)
@@ -206,7 +206,7 @@ Implements IPlugin
 		If Not Me.usrViewContactList Is Nothing Then Me.usrViewContactList.MoveLast()
 	End Sub
 	Public Sub ttbACTContactListCustomizeColumns_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-		If Not Me.usrViewContactList Is Nothing Then Me.usrViewContactList.CustomizeColumns()
+		If Not Me.usrViewContactList Is Nothing Then Me.usrViewContactList.CustomizeColumns(True)
 	End Sub
 	Public Sub tbACTContactListExportToExcel_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
 		If Not Me.usrViewContactList Is Nothing Then Me.usrViewContactList.ExportToExcel()

@@ -600,7 +600,7 @@ Partial Public Class ImpactforACT
                                     ' This call runs once for every history field that matches
                                     ' an extended field, so it may run several times for one
                                     ' activity.
-                                    Dim CustomGallanexExtended As CustomSubEntityGallanex = CustomSubEntityRelations.setActivityExtenedEntity(Me.HostFramework, GallanexEnumorators.EntityDataMode.Write, currentActivity, EntityManagerGallanexExtended, EntityManagerGallanexRelation)
+                                    Dim CustomGallanexExtended As CustomSubEntityGallanex = CustomSubEntityRelations.setActivityExtenedEntity(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityDataMode.Write, currentActivity, EntityManagerGallanexExtended, EntityManagerGallanexRelation)
 
                                     If CustomGallanexExtended IsNot Nothing Then
 

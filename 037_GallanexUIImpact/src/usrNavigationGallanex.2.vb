@@ -457,7 +457,7 @@ Partial Public Class usrNavigationGallanex
             Case " mnuGrid_LookupsSave"
                 LookupSave()
             Case " mnuGrid_LookupsEdit"
-                LookupEdit()
+                EditCriteria()
             Case " mnuGrid_LookupsRemoveAll"
 
             Case "mnuGrid_LookupsButtons"

@@ -286,7 +286,7 @@ Partial Public Class usrNavigationGallanex
       Try
         ' Every contact in the new current list is tagged.
         For Each c As Contact In HostApplication.ApplicationState.CurrentContactList
-          HostApplication.ApplicationState.CurrentContactList.TaggedItems.Add(c)
+          HostApplication.ApplicationState.CurrentContactList.TaggedEntities.Add(c.ID)
         Next
       Catch ex As Exception
         LogError.Write(ex, "GetContactListFromCriteria:TagAllContacts")

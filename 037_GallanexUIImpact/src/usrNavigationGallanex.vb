@@ -135,7 +135,7 @@ Partial Public Class usrNavigationGallanex : Inherits System.Windows.Forms.UserC
             '++++++++++++++++++++++++++++++++++++++++++++++++++++
             'Set the base layout
             '++++++++++++++++++++++++++++++++++++++++++++++++++++
-            GridExFunctions.GridExSaveLayouts(Preferences.PreferenceFolder & "\BaseLayout.Layout", GridEX_Lookups)
+            GridExFunctions.GridExSaveLayouts(Preferences.PreferenceFolder & "\BaseLayout.Layout", GridEX_Lookups, Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime)
 
 
             '++++++++++++++++++++++++++++++++++++++++++++++++++++

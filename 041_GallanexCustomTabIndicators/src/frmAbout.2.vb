@@ -61,7 +61,7 @@ Partial Public NotInheritable Class frmAbout
                         ' Options holds tokens that each end in ";". The Contains test keeps a
                         ' token from being added twice, and Replace removes every copy of it.
                         If CurrentDataRowGroup.Item("Options").ToString.Contains("ONLYOPEN;") = False Then
-                            GridEX_TabsGroups.GetRow.DataRow.row("Options") = CurrentDataRowGroup.Item("Options").ToString & "ONLYOPEN;"
+                            CurrentDataRowGroup.Item("Options") = CurrentDataRowGroup.Item("Options").ToString & "ONLYOPEN;"
                         End If
                     Else
                         CurrentDataRowGroup.Item("Options") = CurrentDataRowGroup.Item("Options").ToString.Replace("ONLYOPEN;", "")
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class frmAbout
                 Case "contactsTab", "historyTab", "notesTab", "libraryTab", "contactAssociationTab", "secondaryTab", "groupsTab"
                     If radOpportunitiesCountOpenGroups.Checked = True Then
                         If CurrentDataRowGroup.Item("Options").ToString.Contains("ONLYOPEN;") = False Then
-                            GridEX_TabsGroups.GetRow.DataRow.row("Options") = CurrentDataRowGroup.Item("Options").ToString & "ONLYOPEN;"
+                            CurrentDataRowGroup.Item("Options") = CurrentDataRowGroup.Item("Options").ToString & "ONLYOPEN;"
                         End If
                     Else
                         CurrentDataRowGroup.Item("Options") = CurrentDataRowGroup.Item("Options").ToString.Replace("ONLYOPEN;", "")

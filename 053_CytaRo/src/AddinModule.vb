@@ -66,17 +66,17 @@ Public Class AddinModule
     End Sub
 
     Private Sub rbnBtnABout_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnABout.OnClick
-        Dim Frm As New AboutBox1()
+        Dim Frm As New frmAboutBox()
         Frm.ShowDialog()
     End Sub
 
 
     Private Sub cbToolbarAbout_Click(ByVal sender As Object) Handles cbToolbarAbout.Click
-        Dim Frm As New AboutBox1()
+        Dim Frm As New frmAboutBox()
         Frm.ShowDialog()
     End Sub
     Private Sub cbABout_Click(ByVal sender As Object) Handles cbAbout.Click
-        Dim Frm As New AboutBox1()
+        Dim Frm As New frmAboutBox()
         Frm.ShowDialog()
     End Sub
 
@@ -277,7 +277,7 @@ Public Class AddinModule
 
     Private Sub AdxCmdABoutOutlook_Click(ByVal sender As Object) Handles AdxCmdABoutOutlook.Click
         Try
-            Dim aboutbox As New AboutBox1
+            Dim aboutbox As New frmAboutBox
             aboutbox.ShowDialog()
         Catch ex As Exception
             LogError.Write(ex, "AdxCmdABoutOutlook_Click")

@@ -40,7 +40,7 @@ Public Class frmSelectFields
 
     Private Sub frmSelectFields_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim Info As New Gallanex.Common.Utilities.v4.AssemblyInfo
+        Dim Info As New AssemblyInfo
 
         ' Beta builds add a suffix so they can be told apart on screen.
         If Info.BetaRelease Then

@@ -26,6 +26,13 @@ Public Class Association
         _GuidParent = ParentContact.ID
         _TypeParent = ParentType
     End Sub
+    ''' <summary>
+    ''' A child of Parent for the contact whose ID is ChildGuid, the text of one section of the associations
+    ''' field (no folder holds this overload; PopulateAssociations calls it).
+    ''' </summary>
+    Public Sub New(ByVal Parent As Association, ByVal ChildGuid As String)
+        Me.New(Parent, Parent.GuidParent, Parent.TypeParent, New System.Guid(ChildGuid), "Child")
+    End Sub
     Public Sub New(ByVal Parent As Association, ByVal ParentGuid As System.Guid, ByVal ParentType As String, ByVal Guid As System.Guid, ByVal Type As String)
         _parentContact = Parent
         If (_parentContact IsNot Nothing) Then

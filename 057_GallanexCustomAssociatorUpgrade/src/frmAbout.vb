@@ -23,6 +23,7 @@ Public Class frmAbout
 
     Private Preferences As Preferences_Custom
     Private AssociationList As ContactList
+    Private ReadOnly AssemblyInfo As AssemblyInfo = UpgradeTheAssociator.AssemblyInfo
 #End Region
 #Region "Constructors"
 
@@ -75,7 +76,7 @@ Public Class frmAbout
 
             ' This is the only criterion, so it has no logical operator joining it to a previous
             ' one.
-            Dim Criteria() As Criteria = {New Criteria(LogicalOperator.Null, 0, 0, FieldColumn, OperatorEnum.NotEmpty, ValueEnum.Value)}
+            Dim Criteria() As Criteria = {New Criteria(Act.Framework.Lookups.LogicalOperator.Null, 0, 0, FieldColumn, OperatorEnum.NotEmpty, ValueEnum.Value)}
             Dim Lookup As ContactLookup = Me.HostFramework.Lookups.LookupContactsReplace(Criteria, True, True)
             aContactlist = Lookup.GetContacts(Nothing)
             ' The table is cleared so that Refresh does not add a second copy of every row.
@@ -85,7 +86,7 @@ Public Class frmAbout
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
-        Dim frmBar As New frmProgressBar
+        Dim frmBar As New Gallanex.Common.Utilities.frmProgressBar
         frmBar.Text = "Analyzing associations "
         frmBar.Visible = True
 
@@ -134,7 +135,7 @@ Public Class frmAbout
         If Data <> Nothing Then
 
 
-            Arr = SplitDelimitedLine(FieldGuid.GetValue(cContact), "|", """")
+            Arr = UpgradeTheAssociator.SplitDelimitedLine(FieldGuid.GetValue(cContact), "|", """")
 
             If Arr.Count = 0 Then Return
             ' The children are not kept in a local variable; the loop below reads them back
@@ -278,7 +279,7 @@ Public Class frmAbout
 
 
     Private Sub OpenSort()
-        Dim frm As New frmSort("TBL_ASSOCIATIONS", True, "Prefix", "Contact")
+        Dim frm As New Gallanex.Common.GridEx.frmSort(Gallanex.Common.Classes.ACTData.ACTTableName.TBL_ASSOCIATIONS, True, "Prefix", "Contact")
         If frm.ShowDialog(Me.GridEXAssociations, Me.ParentForm) = Windows.Forms.DialogResult.OK Then
 
         End If
@@ -287,8 +288,8 @@ Public Class frmAbout
 
 
     Private Sub OpenGroupBy()
-        Dim frm As New Gallanex.Common.GridEx.frmGroupBy("TBL_CUSTOM", False, False, "Contact")
-        If frm.ShowDialog(Me.GridEXAssociations, Me.ParentForm) = Windows.Forms.DialogResult.OK Then
+        Dim frm As New Gallanex.Common.GridEx.frmGroupBy(Me.GridEXAssociations)
+        If frm.ShowDialog(Me.ParentForm) = Windows.Forms.DialogResult.OK Then
 
         End If
 

@@ -208,6 +208,8 @@ Public Class GallanexEnumorators
         Layout = 10
         Normal = 11
         PIVOT = 12
+        GenericUser = 13
+        GenerickAdminExternalSQL = 14
     End Enum
     Public Enum NavPanelName As Integer
         Previous = 0
@@ -1218,6 +1220,63 @@ Public Class GallanexEnumorators
         TSRDP = 20
         Web = 21
         WorkStation = 22
+    End Enum
+
+    ''' <summary>
+    ''' Prefixes of the product grids' column keys (prefix, a space, the field name); the grid
+    ''' functions and the designers tell the columns apart by them ("PRODUCT_SERVICE ",
+    ''' "OPPORTUNITYPRODUCT ", "OPPORTUNITY ").
+    ''' </summary>
+    Public Class gridExSubentityPrefix
+        Public Const Productsvc As String = "PRODUCT_SERVICE"
+        Public Const ProductSubentity As String = "OPPORTUNITYPRODUCT"
+        Public Const Opportunity As String = "OPPORTUNITY"
+    End Class
+
+    ''' <summary>
+    ''' Field names of the product rows that the product grids name their fixed columns by: the
+    ''' column names of the product rows (Opportunities' PopulateProductRowGridEx) and of the
+    ''' opportunity list ("OPPORTUNITY OPPORTUNITY_NAME").
+    ''' </summary>
+    Public Class ReservedFieldNames
+        Public Const ID As String = "ID"
+        Public Const CreateDate As String = "CreateDate"
+        Public Const EditDate As String = "EditDate"
+        Public Const Opportunity_id As String = "OpportunityID"
+        Public Const Opportunity_Name As String = "OPPORTUNITY_NAME"
+        Public Const Type As String = "Type"
+        Public Const Name As String = "Name"
+        Public Const Item As String = "ItemNumber"
+        Public Const Price As String = "Price"
+        Public Const Quantity As String = "Quantity"
+        Public Const Discount As String = "Discount"
+        Public Const AdjustedPrice As String = "AdjustedPrice"
+        Public Const Cost As String = "Cost"
+        Public Const Subtotal As String = "SubTotal"
+    End Class
+
+    ''' <summary>
+    ''' What a field is to the math functions (the codes of Math's Get*FieldCalculationType):
+    ''' 1 in an active formula, 0 the result of one, -9 / -8 in an inactive formula / result, -1 none.
+    ''' </summary>
+    Public Enum MathFunctionCalc As Integer
+        NotACalculationField = -1
+        Resultfield = 0
+        MathFormula = 1
+        Validation = -8
+        MathFunctionDoesNotExist = -9
+    End Enum
+
+    ''' <summary>
+    ''' The same codes under the names the edit forms use.
+    ''' </summary>
+    Public Enum FieldCalculationType As Integer
+        NonMathField = -1
+        ResultOfCalculation = 0
+        MathResults = 0
+        Formula = 1
+        MathFormula = 1
+        PartOfMathFunction = -9
     End Enum
 
     ''' <summary>

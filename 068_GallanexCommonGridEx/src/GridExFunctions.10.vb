@@ -13,6 +13,7 @@ Imports Janus.Windows.Common
 Imports Janus.Windows.CalendarCombo
 
 Imports DevExpress.XtraEditors
+Imports TextAlignment = Janus.Windows.GridEX.TextAlignment
 
 
 Partial Public Class GridExFunctions

@@ -141,6 +141,7 @@ Partial Public Class GridExFunctions
     Public Enum DefaultStyleType As Integer
         ImpactV5 = 0
         ImpactAOS = 1
+        ActiveBlue = 2
     End Enum
 
 

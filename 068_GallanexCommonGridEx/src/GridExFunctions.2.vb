@@ -17,6 +17,15 @@ Imports Janus.Windows.GridEX
 Imports Act.Framework.MutableEntities
 Imports Act.Framework.Activities
 Imports Act.Framework.CustomEntities
+' The classes whose Get...FieldDescriptorByANY functions this file calls unqualified (Products' GetFieldDescriptorByDisplayName is named in full).
+Imports Gallanex.Common.Classes.Contacts
+Imports Gallanex.Common.Classes.Companies
+Imports Gallanex.Common.Classes.Groups
+Imports Gallanex.Common.Classes.Opportunities
+Imports Gallanex.Common.Classes.Notes
+Imports Gallanex.Common.Classes.Histories
+Imports Gallanex.Common.Classes.Activities
+Imports Gallanex.Common.Classes.CustomSubEntity
 
 Partial Public Class GridExFunctions
 
@@ -158,7 +167,7 @@ Partial Public Class GridExFunctions
                             If mGridColumn.DataMember.ToUpper = "OPPORTUNITY OPPORTUNITYID" Then
                                 mGridColumn.Tag = New FieldDescriptor("OPPORTUNITY", "OPPORTUNITYID", RecordType.Opportunity_Product, FieldDataType.Integer)
                             Else
-                                mGridColumn.Tag = GetFieldDescriptorByDisplayName(mGridColumn.DataMember, _
+                                mGridColumn.Tag = Gallanex.Common.Classes.Products.GetFieldDescriptorByDisplayName(mGridColumn.DataMember, _
                                     HostFramework.Products.OpportunityProductManager)
                             End If
                         ElseIf mGridColumn.DataMember.ToUpper.StartsWith("NOTE ") Then

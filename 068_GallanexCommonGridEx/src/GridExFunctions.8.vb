@@ -95,7 +95,8 @@ Partial Public Class GridExFunctions
                 If col.ShowInFieldChooser Then
                     If col.Visible Then
                         sw.Append("""" & col.Caption.ToString & """")
-                        If iStr = lngColumnCount - 1 Then
+                        iStr += 1
+                        If iStr = lngColumnCount Then
                             sw.Append(" ")
                         Else
                             sw.Append(",")
@@ -119,7 +120,8 @@ Partial Public Class GridExFunctions
                                 ' Embedded quotes are doubled, so He said "hi" becomes "He said
                                 ' ""hi""".
                                 sw.Append("""" & rw.Cells(col.DataMember).Value.ToString.Replace("""", """""") & """")
-                                If iv = lngColumnCount - 1 Then
+                                iv += 1
+                                If iv = lngColumnCount Then
                                     sw.Append(" ")
                                 Else
                                     sw.Append(",")
@@ -163,7 +165,8 @@ Partial Public Class GridExFunctions
                 If col.ShowInFieldChooser Then
                     If col.Visible Then
                         sw.Append("""" & col.Caption.ToString & """")
-                        If iStr = lngColumnCount - 1 Then
+                        iStr += 1
+                        If iStr = lngColumnCount Then
                             sw.Append(" ")
                         Else
                             sw.Append(",")
@@ -184,7 +187,8 @@ Partial Public Class GridExFunctions
                                 If rw.Table.Columns(col.DataMember) Is Nothing Then Continue For
                                 ' DBNull converts to an empty string, so null fields become "".
                                 sw.Append("""" & rw.Item(col.DataMember).ToString.Replace("""", """""") & """")
-                                If iv = lngColumnCount - 1 Then
+                                iv += 1
+                                If iv = lngColumnCount Then
                                     sw.Append(" ")
                                 Else
                                     sw.Append(",")

@@ -6,6 +6,7 @@ Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Utilities
 Imports Janus.Data
 Imports Janus.Windows.GridEX
+Imports CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity
 
 Public Class frmMathSums
 

@@ -7,6 +7,9 @@ Imports Act.Framework.CustomEntities
 Imports Gallanex.Common.Utilities.GallanexEnumorators
 Imports Gallanex.Common.Utilities.LogError
 Imports Act.UI
+Imports CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity
+Imports ParentEntity = Act.Framework.CustomEntities.ParentEntity
+Imports MessageBox = System.Windows.Forms.MessageBox
 
 ''' <summary>
 ''' Dialog that edits the passed GridEX in place. Both lists hold ObjectNamed entries whose Value is

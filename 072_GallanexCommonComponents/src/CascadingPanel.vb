@@ -184,7 +184,7 @@ Imports System.Drawing
                     Case ACTData.ACTTableName.Opportunity_Custom
                         _DBFieldDescriptor = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, ColumnName)
                     Case ACTData.ACTTableName.CustomEntity
-                        _DBFieldDescriptor = CustomSubEntity.GetDBFieldDescriptorByANYString(Me.ColumnName, EntityManager)
+                        _DBFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetDBFieldDescriptorByANYString(Me.ColumnName, EntityManager)
                     Case ACTData.ACTTableName.None
 
                 End Select

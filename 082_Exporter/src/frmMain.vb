@@ -63,7 +63,7 @@ Public Class frmMain
     ' The plug-in ID.
     Const PluginMode As PluginModes = PluginModes.Exporter
 
-    Friend Shared AssemblyInfo As New AssemblyInfo
+    Friend Shared AssemblyInfo As New AssemblyInfoEx
 
     Private CurrentPadFile As String = String.Empty
     Private CurrentDatabase As String = String.Empty
@@ -681,9 +681,9 @@ Public Class frmMain
                                     If Not dtfield.Rows(0).Item(columnInvolved) Is DBNull.Value Then
                                         strData = CStr(dtfield.Rows(0).Item(columnInvolved))
                                         If strData.StartsWith("{\rtf") Then
-                                            strData = RTF.ConvertRTFtoTXT(strData, rtf)
+                                            strData = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(strData, rtf)
                                         ElseIf strData.StartsWith("<!DOCTYPE html") Then
-                                            strData = RTF.ConvertHTMLtoTXT(strData)
+                                            strData = Gallanex.Common.Classes.RTF.ConvertHTMLtoTXT(strData)
                                         Else
                                             strData = strData
                                         End If

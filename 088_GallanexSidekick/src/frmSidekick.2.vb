@@ -53,23 +53,25 @@ Partial Public Class frmSidekick
 
 #Region " ACCESSORS "
 
-    Private Property CurrentViewMode() As ViewMode
-        Get
-            Return _ViewMode
-        End Get
-        Set(ByVal value As ViewMode)
-            _ViewMode = value
-        End Set
-    End Property
+    ' Left out: repeats of CurrentViewMode and CurrentEntityName, which frmSidekick4.Designer.vb
+    ' holds with the saving of the startup view that SetViewModeStartup reads.
+    'Private Property CurrentViewMode() As ViewMode
+    '    Get
+    '        Return _ViewMode
+    '    End Get
+    '    Set(ByVal value As ViewMode)
+    '        _ViewMode = value
+    '    End Set
+    'End Property
 
-    Private Property CurrentEntityName() As String
-        Get
-            Return _EntityName
-        End Get
-        Set(ByVal Value As String)
-            _EntityName = Value
-        End Set
-    End Property
+    'Private Property CurrentEntityName() As String
+    '    Get
+    '        Return _EntityName
+    '    End Get
+    '    Set(ByVal Value As String)
+    '        _EntityName = Value
+    '    End Set
+    'End Property
 
 #End Region
 

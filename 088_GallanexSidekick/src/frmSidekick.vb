@@ -42,7 +42,8 @@ Partial Public Class frmSidekick
     ''' them with AddHandler, and call RemoveHandler when the object is replaced or disposed;
     ''' otherwise the old instance keeps calling into this form.
     ''' </summary>
-    Friend ProductMode As Mode
+    ' Left out: a repeat of the ProductMode property in frmSidekick.2.vb.
+    'Friend ProductMode As Mode
     Private HostFramework As Act.Framework.ActFramework
     Private PreferencesStandAlone As Gallanex.Common.Classes.Preferences_StandAlone
     Private PreferencesDIT As Gallanex.Common.Classes.Preferences_Impact

@@ -1,6 +1,6 @@
 using DevExpress.XtraEditors;
 using System.Windows.Forms;
-using static Gallanex.AI.Enumerators;
+using static Enumerators;
 using DevExpress.XtraEditors.Controls;
 using Gallanex.AI.UI.helpers;
 

@@ -2,7 +2,7 @@ using DevExpress.XtraEditors;
 using System.Windows.Forms;
 using DevExpress.XtraEditors.Controls;
 using Gallanex.AI.UI.helpers;
-using static Gallanex.AI.Enumerators;
+using static Enumerators;
 
 
 namespace CustomAIControls

@@ -3,7 +3,7 @@ using DevExpress.Utils;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Repository;
 using System;
-using static Gallanex.AI.Enumerators;
+using static Enumerators;
 using System.Drawing;
 using System.Security.Policy;
 using Gallanex.AI.UI.helpers;

@@ -788,7 +788,7 @@ Public Class AttachedToList
                         Dim AttachedContactList As ContactList
                         ' The extended picker is used only when the network preference is exactly
                         ' "TRUE".
-                        AttachedContactList = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, CType(EntityBindingSource.Current, CustomSubEntityGallanex), _ACTEntityContactText, IIf(PreferencesNetwork.GetValue("ExtendedPickerForm") = "TRUE", True, False), _OpenPickerEmpty, _OpenPickerCompanyContacts)
+                        AttachedContactList = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, CType(EntityBindingSource.Current, CustomSubEntityGallanex), _ACTEntityContactText, IIf(PreferencesNetwork.GetValue("ExtendedPickerForm") = "TRUE", True, False), _OpenPickerEmpty, _OpenPickerCompanyContacts, Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime)
                         If AttachedContactList IsNot Nothing Then
                             If AttachedContactList.Count = 0 Then
                                 CType(EntityBindingSource.Current, CustomSubEntityGallanex).ClearContacts()
@@ -1259,7 +1259,7 @@ Public Class AttachedToList
             If sLinkText Is Nothing = True Then Exit Sub
             Dim oWebUri As System.Uri = Nothing
             If sLinkText.ToUpper.IndexOf("WWW") = -1 = False AndAlso TryGetWebUri(sLinkText, oWebUri) Then                 'This is a web link so use the browser to route and open
-                Process.Start(oWebUri.AbsoluteUri)
+                System.Diagnostics.Process.Start(oWebUri.AbsoluteUri)
             ElseIf sLinkText.IndexOf("@") = -1 = False Then                                                                 'This is an email address so use email to route and open
                 If AttachedToOpp = True Then
                     ' In opportunity mode, the mailto link carries the opportunity name as its
@@ -1364,11 +1364,9 @@ Public Class AttachedToList
                 Case Else
                     grid = GridEX_Contacts
             End Select
-            Dim f As New frmSort(ACTData.ACTTableName.TBL_CUSTOM, grid, Nothing)
-            If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' Sort keys are replaced, not merged.
-                grid.RootTable.SortKeys.Clear()
-                grid.RootTable.SortKeys.AddRange(f.GetSortKeys)
+            Dim f As New frmSort(ACTData.ACTTableName.TBL_CUSTOM, False, Nothing)
+            ' Sort keys are replaced, not merged (the built frmSort sets them itself on OK).
+            If f.ShowDialog(grid, Me.ParentForm) = Windows.Forms.DialogResult.OK Then
                 grid.Refetch()
                 grid.Refresh()
             End If
@@ -1471,7 +1469,7 @@ Public Class AttachedToList
             End Select
             Dim ofilename As String = ""
             ofilename = GridExFunctions.Export(grid, Nothing)
-            If System.IO.File.Exists(ofilename) = True Then Process.Start(ofilename)
+            If System.IO.File.Exists(ofilename) = True Then System.Diagnostics.Process.Start(ofilename)
         Catch ex As Exception
             LogError.Write(ex, "GridExExportClick")
         End Try
@@ -1580,7 +1578,7 @@ Public Class AttachedToList
                         For Each skey As String In ArrayOfHiddenColumns
                             GridEX_opps.RootTable.Columns.Remove(skey)
                         Next
-                        Opportunities.AddColumnsFromACTFieldDefinitions(HostFramework, GridEX_opps)
+                        Opportunities.AddColumnsFromFieldDescriptors(HostFramework, GridEX_opps, True)
                         ' After adding, every opportunity column is switched to Bound.
                         For Each oColumn As GridEXColumn In GridEX_opps.RootTable.Columns
                             oColumn.BoundMode = ColumnBoundMode.Bound

@@ -258,7 +258,7 @@ Namespace CustomControls
                                 ' no form to the constructor. EntityBindingSource must be
                                 ' assigned, or this line throws and the message box below reports
                                 ' it.
-                                FrameObject.CompileAndRunCode("C#", ACTCodeSnippet.ToString, Me.FindForm(), EntityBindingSource.Current, EntityManager)
+                                FrameObject.CompileAndRunCode("C#", ACTCodeSnippet.ToString, String.Empty, Me.FindForm(), EntityBindingSource.Current, EntityManager)
 
                             End If
 
@@ -276,7 +276,7 @@ Namespace CustomControls
                     ' the exception message and get the detailed error dialog. Everything else
                     ' gets a plain message box.
                     If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-                        Dim db As New frmErrorVB(ex, "uibtnTest_Click")
+                        Dim db As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
                         ' TopMost, with the host application as owner, keeps the dialog in front
                         ' of the CRM window.
                         db.TopMost = True

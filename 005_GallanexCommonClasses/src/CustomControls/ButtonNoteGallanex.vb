@@ -202,7 +202,7 @@ Public Class ButtonNoteGallanex
                             ' Only the C# path receives EntityManager. Both paths pass the current
                             ' binding item, so EntityBindingSource must be set when a script is
                             ' attached.
-                            c.CompileAndRunCode("C#", ACTCodeSnippet.ToString, Me.FindForm, EntityBindingSource.Current, EntityManager)
+                            c.CompileAndRunCode("C#", ACTCodeSnippet.ToString, String.Empty, Me.FindForm, EntityBindingSource.Current, EntityManager)
                         End If
                     Else
                         Dim c As New CompilerDynamicVB(HostApplication, HostFramework, Me.FindForm)
@@ -217,7 +217,7 @@ Public Class ButtonNoteGallanex
                 ' Failures to load an assembly or find a file get the detailed error dialog. Every
                 ' other error goes to a plain message box.
                 If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-                    Dim d = New frmErrorVB(ex, "uibtnTest_Click") With {.TopMost = True}
+                    Dim d = New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click") With {.TopMost = True}
                     d.ShowDialog(HostApplication)
 
 

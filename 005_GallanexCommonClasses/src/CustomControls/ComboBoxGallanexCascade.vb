@@ -111,22 +111,22 @@ Namespace CustomControls
                     ' throw, which is logged.
                     Select Case ACTTable
                         Case "CONTACT"
-                            ContactFieldDescriptor = GetContactFieldDescriptorByANY(value, HostFramework)
+                            ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(value, HostFramework)
                             ' Removing first means setting ACTField again for a contact does not
                             ' subscribe the same handler twice.
                             RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "COMPANY"
-                            CompanyFieldDescriptor = GetCompanyFieldDescriptorByANY(value, HostFramework)
+                            CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, HostFramework)
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "GROUP"
-                            GroupFieldDescriptor = GetGroupFieldDescriptorByANY(value, HostFramework)
+                            GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(value, HostFramework)
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "OPPORTUNITY"
-                            OpportunityFieldDescriptor = GetOpportunityFieldDescriptorByANYMutable(HostFramework, value)
+                            OpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, value)
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                     End Select

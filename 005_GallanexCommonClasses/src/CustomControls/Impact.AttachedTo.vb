@@ -233,7 +233,7 @@ Public Class AttachedTo
 
             ' blnUserOnly is True only when the preference "ExtendedPickerForm" is exactly "TRUE".
             ' Without preferences (no HostFramework yet) it stays False.
-            colcontact = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, EntityBindingSource.Current, "Contact", blnUserOnly, OpenPickerEmpty, OpenPickerCompanyContacts)
+            colcontact = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, EntityBindingSource.Current, "Contact", blnUserOnly, OpenPickerEmpty, OpenPickerCompanyContacts, Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime)
             ' A Nothing result leaves the record and the display untouched. An empty list clears
             ' every link through the subclass's ClearContacts. Any other list is handed to
             ' SetContacts.
@@ -334,7 +334,7 @@ Public Class AttachedTo
 
 
             ' The picker lists records of the custom table named by ACTTable.
-            Dim form As New Gallanex.Common.Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, ACTTable)
+            Dim form As New Gallanex.Common.Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, ACTTable, Nothing, False, Gallanex.Common.Utilities.GallanexEnumorators.HostApplicationType.ACTApplication)
             Dim result As DialogResult = form.ShowDialog(HostApplication)
 
             If result = DialogResult.OK Then
@@ -376,7 +376,7 @@ Public Class AttachedTo
 
     <Browsable(True)> _
     <Category("ACT!")> _
-    <TypeConverter(GetType(Common.Utilities.ACTTableTypeConverterWithEntity))> _
+    <TypeConverter(GetType(ACTTableTypeConverterWithEntity))> _
     Public Property EntityName As String
         Get
             ' Reads always return ACTTable. An assigned value is kept only in _EntityName.
@@ -495,7 +495,7 @@ Public Class AttachedTo
 #Region "ACT ATTRIBUTES"
 #Region "FIELDS"
 
-    <TypeConverter(GetType(Common.Utilities.ACTTableTypeConverter))> _
+    <TypeConverter(GetType(ACTTableTypeConverter))> _
     Public Property ACTTable As String
         Get
             Return _ACTTable
@@ -560,7 +560,7 @@ Public Class AttachedTo
     , DefaultValue(True) _
     , Browsable(False) _
     , Description("Can the end-user remove this control from the form.") _
-    , TypeConverter(GetType(Common.Utilities.DesignerTypeConverter))>
+    , TypeConverter(GetType(DesignerTypeConverter))>
     Public Property ACTisRemovable As String
         Get
             Return CStr(_ACTisRemovable)

@@ -447,7 +447,7 @@ Namespace CustomControls
 
     <Category("Custom"),
      Browsable(True),
-     DefaultValue(ContactAddMode.ShowAll),
+     DefaultValue(ContactAddMode.AttactParentContacts),
      Description("What contacts are attached when adding a new record.")>
     Public Property OnNew_Contacts() As ContactAddMode
       Get
@@ -460,7 +460,7 @@ Namespace CustomControls
 
     <Category("Custom"),
      Browsable(True),
-     DefaultValue(CompanyAddMode.Add),
+     DefaultValue(CompanyAddMode.AttactParentCompany),
      Description("What companies are attached when adding a new record.")>
     Public Property OnNew_Company() As CompanyAddMode
       Get
@@ -473,7 +473,7 @@ Namespace CustomControls
 
     <Category("Custom"),
      Browsable(True),
-     DefaultValue(GroupAddMode.None),
+     DefaultValue(GroupAddMode.AttactParentGroups),
      Description("What groups are attached when adding a new record.")>
     Public Property OnNew_Group() As GroupAddMode
       Get
@@ -486,7 +486,7 @@ Namespace CustomControls
 
     <Category("Custom"),
      Browsable(True),
-     DefaultValue(OpportunityAddMode.None),
+     DefaultValue(OpportunityAddMode.AttactParentOpportunities),
      Description("What opportunities are attached when adding a new record.")>
     Public Property OnNew_Opportunity() As OpportunityAddMode
       Get
@@ -651,7 +651,7 @@ Namespace CustomControls
           ' outer handler only logs the error, so no dialog appears.
           tname = CInt(_CustomTable)
 
-          wzcf = New wzdSelectCustomField(HostFramework, Preferences, tname, Act.Framework.Database.FieldDataType.Image, sFieldName, sFieldName)
+          wzcf = New wzdSelectCustomField(HostFramework, Preferences, tname, Act.Framework.Database.FieldDataType.Image, sFieldName)
           If wzcf.ShowDialog(CType(HostApplication, Form)) = System.Windows.Forms.DialogResult.OK Then
             sFieldName = wzcf.GetFieldName
             PreferencesNetwork.SetValue(Me.EntityManager.ManagedEntity.Name & ".AddNewBatchPhoto.FieldName", sFieldName)

@@ -22,7 +22,7 @@ Partial Public Class AttachedToCustomTable
     Public Sub SubItemBatch()
         Try
             ' The dialog opens with the source table the user picked last time already selected.
-            Dim Selection As New frmSelectEntityAndSubItemBatch(HostApplication, HostFramework, PreferencesNetwork, Me.PreferencesNetwork.GetValue("AddNewBatch.Entityname"), GallanexEnumorators.ApplicationMode.Impact)
+            Dim Selection As New frmSelectEntityAndSubItemBatch(HostApplication, HostFramework, PreferencesNetwork, Me.PreferencesNetwork.GetValue("AddNewBatch.Entityname"))
 
             If Selection.ShowDialog(DirectCast(HostApplication, Form)) = DialogResult.OK Then
                 Dim oldCursor As Cursor = Cursor.Current

@@ -78,49 +78,49 @@ Private Function GetSortStringFromCriteria(ByVal SortCriteriaList As SortCriteri
                             End If
                         End If
                     Next
-                ElseIf TypeOf mysortcriteria.Property Is Contacts.ContactFieldDescriptor Then
+                ElseIf TypeOf mysortcriteria.Property Is Act.Framework.Contacts.ContactFieldDescriptor Then
                     ' do addition work that needs to be done for this type of entity
                     For Each col As GridEXColumn In GridEX_CustomTables.RootTable.Columns
                         If col.Visible = True Then
-                            If TypeOf col.Tag Is Contacts.ContactFieldDescriptor Then
-                                If DirectCast(mysortcriteria.Property, Contacts.ContactFieldDescriptor).Alias Is Nothing = False Then
-                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[CONTACT " & DirectCast(mysortcriteria.Property, Contacts.ContactFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                            If TypeOf col.Tag Is Act.Framework.Contacts.ContactFieldDescriptor Then
+                                If DirectCast(mysortcriteria.Property, Act.Framework.Contacts.ContactFieldDescriptor).Alias Is Nothing = False Then
+                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[CONTACT " & DirectCast(mysortcriteria.Property, Act.Framework.Contacts.ContactFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                     Exit For
                                 End If
                             End If
                         End If
                     Next
-                ElseIf TypeOf mysortcriteria.Property Is Companies.CompanyFieldDescriptor Then
+                ElseIf TypeOf mysortcriteria.Property Is Act.Framework.Companies.CompanyFieldDescriptor Then
                     ' do addition work that needs to be done for this type of entity
                     For Each col As GridEXColumn In GridEX_CustomTables.RootTable.Columns
                         If col.Visible = True Then
-                            If TypeOf col.Tag Is Companies.CompanyFieldDescriptor Then
-                                If DirectCast(mysortcriteria.Property, Companies.CompanyFieldDescriptor).Alias Is Nothing = False Then
-                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[COMPANY " & DirectCast(mysortcriteria.Property, Companies.CompanyFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                            If TypeOf col.Tag Is Act.Framework.Companies.CompanyFieldDescriptor Then
+                                If DirectCast(mysortcriteria.Property, Act.Framework.Companies.CompanyFieldDescriptor).Alias Is Nothing = False Then
+                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[COMPANY " & DirectCast(mysortcriteria.Property, Act.Framework.Companies.CompanyFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                     Exit For
                                 End If
                             End If
                         End If
                     Next
-                ElseIf TypeOf mysortcriteria.Property Is Groups.GroupFieldDescriptor Then
+                ElseIf TypeOf mysortcriteria.Property Is Act.Framework.Groups.GroupFieldDescriptor Then
                     ' do addition work that needs to be done for this type of entity
                     For Each col As GridEXColumn In GridEX_CustomTables.RootTable.Columns
                         If col.Visible = True Then
-                            If TypeOf col.Tag Is Groups.GroupFieldDescriptor Then
-                                If DirectCast(mysortcriteria.Property, Groups.GroupFieldDescriptor).Alias Is Nothing = False Then
-                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[GROUP " & DirectCast(mysortcriteria.Property, Groups.GroupFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                            If TypeOf col.Tag Is Act.Framework.Groups.GroupFieldDescriptor Then
+                                If DirectCast(mysortcriteria.Property, Act.Framework.Groups.GroupFieldDescriptor).Alias Is Nothing = False Then
+                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[GROUP " & DirectCast(mysortcriteria.Property, Act.Framework.Groups.GroupFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                     Exit For
                                 End If
                             End If
                         End If
                     Next
-                ElseIf TypeOf mysortcriteria.Property Is Opportunities.OpportunityFieldDescriptor Then
+                ElseIf TypeOf mysortcriteria.Property Is Act.Framework.Opportunities.OpportunityFieldDescriptor Then
                     ' do addition work that needs to be done for this type of entity
                     For Each col As GridEXColumn In GridEX_CustomTables.RootTable.Columns
                         If col.Visible = True Then
-                            If TypeOf col.Tag Is Opportunities.OpportunityFieldDescriptor Then
-                                If DirectCast(mysortcriteria.Property, Opportunities.OpportunityFieldDescriptor).Alias Is Nothing = False Then
-                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[OPPORTUNITY " & DirectCast(mysortcriteria.Property, Opportunities.OpportunityFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                            If TypeOf col.Tag Is Act.Framework.Opportunities.OpportunityFieldDescriptor Then
+                                If DirectCast(mysortcriteria.Property, Act.Framework.Opportunities.OpportunityFieldDescriptor).Alias Is Nothing = False Then
+                                    outStr += IIf(outStr <> String.Empty, ", ", "") & "[OPPORTUNITY " & DirectCast(mysortcriteria.Property, Act.Framework.Opportunities.OpportunityFieldDescriptor).Alias & "]" & IIf(mysortcriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                     Exit For
                                 End If
                             End If
@@ -168,9 +168,9 @@ Private Function GetSortStringFromCriteria(ByVal SortCriteriaList As SortCriteri
                                         FieldName = "PRIVATE"
                                     ElseIf mysortcriteria.Property.Name = "CreateUserName" Then
                                         FieldName = "RECORD_CREATOR"
-                                    ElseIf mysortcriteria.Property.Name = "EndDate" And CType(col.Tag, Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then 'for both activities and history, gets mapped to 2 diff tables.
+                                    ElseIf mysortcriteria.Property.Name = "EndDate" And CType(col.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then 'for both activities and history, gets mapped to 2 diff tables.
                                         FieldName = "END_DATE_TIME"
-                                    ElseIf mysortcriteria.Property.Name = "EndDate" And CType(col.Tag, Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then 'for both activities and history, gets mapped to 2 diff tables
+                                    ElseIf mysortcriteria.Property.Name = "EndDate" And CType(col.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then 'for both activities and history, gets mapped to 2 diff tables
                                         FieldName = "END_DATE_TIME"
                                     End If
 
@@ -230,7 +230,7 @@ Private ReadOnly Property GetSelectStringfromGridExUnified() As String
             Next
             Return OutStr
         Catch ex As Exception
-            LogError.Write(ex)
+            LogError.Write(ex, "GetSelectStringfromGridExUnified")
         End Try
         ' On an exception the error is logged and the text built so far is returned, which can
         ' stop partway through the sort keys.

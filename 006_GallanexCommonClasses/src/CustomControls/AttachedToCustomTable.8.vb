@@ -135,7 +135,7 @@ Namespace CustomControls
                                 If CStr(cell.Column.DataMember) = "CONTACT CONTACT" Then
                                     Dim CustomSubEntity As CustomSubEntityGallanex = Nothing
                                     If CustomSubEntity Is Nothing Then
-                                        CustomSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(e.Row.DataRow(RecordGUIDColumnKey).ToString()), ChildEntityManager)
+                                        CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(e.Row.DataRow(RecordGUIDColumnKey).ToString()), ChildEntityManager)
                                     End If
 
                                     Dim ChildList = CustomSubEntity.GetContacts(Nothing)
@@ -181,7 +181,7 @@ Namespace CustomControls
 
                                     Dim CustomSubEntity As CustomSubEntityGallanex = Nothing
                                     If CustomSubEntity Is Nothing Then
-                                        CustomSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(e.Row.DataRow(RecordGUIDColumnKey).ToString()), ChildEntityManager)
+                                        CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(e.Row.DataRow(RecordGUIDColumnKey).ToString()), ChildEntityManager)
                                     End If
 
                                     Dim ChildList = CustomSubEntity.GetCompanies(Nothing)
@@ -322,7 +322,7 @@ Namespace CustomControls
                         If CustomSubEntity Is Nothing Then
                             ' This cast needs the column to hold a Guid value. The record branch
                             ' below parses its string form instead.
-                            CustomSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(CType(sender.GetRow(sender.row).DataRow.item(RecordGUIDColumnKey), Guid), ChildEntityManager)
+                            CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(CType(sender.GetRow(sender.row).DataRow.item(RecordGUIDColumnKey), Guid), ChildEntityManager)
                         End If
                         If CustomSubEntity IsNot Nothing Then
                             Dim HostCursor As Cursor = Cursor.Current
@@ -353,7 +353,7 @@ Namespace CustomControls
 
                     Dim CustomSubEntity As CustomSubEntityGallanex = Nothing
                     If CustomSubEntity Is Nothing Then
-                        CustomSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(sender.GetRow(sender.row).DataRow.item(RecordGUIDColumnKey).ToString), ChildEntityManager)
+                        CustomSubEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(New Guid(sender.GetRow(sender.row).DataRow.item(RecordGUIDColumnKey).ToString), ChildEntityManager)
                     End If
 
                     If CustomSubEntity IsNot Nothing Then

@@ -141,26 +141,25 @@ Namespace CustomControls
             Try
                 Gallanex.Common.GridEx.GridExFunctions.PrintPreview(ParentForm, GridEX_CustomTables, PreferencesEntity, HostFramework.CurrentDatabase)
             Catch ex As Exception
-                Write(ex, "OpenPrintPreview")
+                LogError.Write(ex, "OpenPrintPreview")
             End Try
         End Sub
 
         Public Sub OpenSort()
             Try
 
-                Dim sSort = New frmSort(ACTData.ACTTableName.TBL_CUSTOM, GridEX_CustomTables, Nothing)
+                Dim sSort = New frmSort(ACTData.ACTTableName.TBL_CUSTOM, False, Nothing)
 
                 ' Sort keys are replaced only on OK. Refetch re-applies them to the rows before
                 ' the repaint.
-                If sSort.ShowDialog() = DialogResult.OK Then
-                    GridEX_CustomTables.RootTable.SortKeys.Clear()
-                    GridEX_CustomTables.RootTable.SortKeys.AddRange(sSort.GetSortKeys())
+                ' The built frmSort replaces the grid's sort keys itself on OK.
+                If sSort.ShowDialog(GridEX_CustomTables, ParentForm) = DialogResult.OK Then
                     GridEX_CustomTables.Refetch()
                     GridEX_CustomTables.Refresh()
                 End If
 
             Catch ex As Exception
-                Write(ex, "OpenSort")
+                LogError.Write(ex, "OpenSort")
             End Try
         End Sub
 
@@ -184,7 +183,7 @@ Namespace CustomControls
                 End Select
 
             Catch ex As Exception
-                Write(ex, "OpenGroupBy")
+                LogError.Write(ex, "OpenGroupBy")
             End Try
         End Sub
 
@@ -225,7 +224,7 @@ Namespace CustomControls
                 End If
 
             Catch ex As Exception
-                Write(ex, "GridExExportClick")
+                LogError.Write(ex, "GridExExportClick")
             End Try
         End Sub
 
@@ -252,7 +251,7 @@ Namespace CustomControls
                 End If
                 Savelayouts(False)
             Catch ex As Exception
-                Write(ex, "OpenAppearance")
+                LogError.Write(ex, "OpenAppearance")
             End Try
         End Sub
 
@@ -293,7 +292,7 @@ Namespace CustomControls
                 ElseIf sResult = DialogResult.Yes Then
                 End If
             Catch ex As Exception
-                Write(ex, "CustomizeColumns")
+                LogError.Write(ex, "CustomizeColumns")
             End Try
         End Sub
 
@@ -314,7 +313,7 @@ Namespace CustomControls
                 RefreshUI(Nothing)
                 sForm.Close()
             Catch ex As Exception
-                Write(ex, "OpenColumnLayouts")
+                LogError.Write(ex, "OpenColumnLayouts")
             End Try
         End Sub
 
@@ -411,7 +410,7 @@ Namespace CustomControls
                 End If
                 GridexSetEditMode()
             Catch ex As Exception
-                Write(ex, "ColumnEditMode")
+                LogError.Write(ex, "ColumnEditMode")
             End Try
         End Sub
 
@@ -449,7 +448,7 @@ Namespace CustomControls
         Private Sub EditColumnsDetails(ByVal column As GridEXColumn, ByVal lAddNew As Boolean)
             Try
 
-                Dim sForm As New frmSelectColumnEdit(HostApplication, HostFramework, column)
+                Dim sForm As New Gallanex.Common.Views.frmSelectColumnEdit(HostApplication, HostFramework, column)
                 If lAddNew Then
                     column = New GridEXColumn
                     column.Caption = "Untitled"
@@ -532,7 +531,7 @@ Namespace CustomControls
                 End If
 
             Catch ex As Exception
-                Write(ex, "EditColumnsDetails")
+                LogError.Write(ex, "EditColumnsDetails")
             End Try
         End Sub
 
@@ -549,7 +548,7 @@ Namespace CustomControls
                     End If
                 End If
             Catch ex As Exception
-                Write(ex, "SaveLayouts")
+                LogError.Write(ex, "SaveLayouts")
             End Try
         End Sub
 

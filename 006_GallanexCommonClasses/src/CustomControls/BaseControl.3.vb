@@ -251,7 +251,7 @@ Namespace CustomControls
         ' A custom-parent table needs its parent table named before fields can be listed.
         ' Cancelling that dialog returns False and changes nothing.
         If TableTypeParent = ACTData.ACTTableName.TBL_CUSTOMPARENT And EntityNameParent = String.Empty Then
-          Dim Form As New Components.wzdSelectTable(Nothing, Me.HostFramework, EntityNameParent)
+          Dim Form As New Components.wzdSelectTable(Nothing, Me.HostFramework, EntityNameParent, True, GallanexEnumorators.ComponentStyle.None)
           If Form.ShowDialog(Me) = DialogResult.OK Then
             EntityNameParent = Form.GetTableName
           Else
@@ -263,7 +263,7 @@ Namespace CustomControls
         ' The wizard is seeded with the current settings. GeneratedTextBox is passed through
         ' unchanged, and every other type starts from defaultFieldDataType. Contact tables
         ' identify the field by its display name, while other tables use FieldName.
-        Dim Form1 As New wzdSelectCustomField(Me.HostFramework, Preferences, Me.ParentForm, TableTypeActive,
+        Dim Form1 As New wzdSelectProgressBar(Me.HostFramework, Preferences, Me.ParentForm, TableTypeActive,
                                               CType(IIf(ActFieldDataType = FieldDataType.GeneratedTextBox, FieldDataType.GeneratedTextBox, defaultFieldDataType), FieldDataType),
                                               EntityName,
                                               IIf(TableTypeActive = ACTData.ACTTableName.TBL_CONTACT, ACTField, FieldName),

@@ -531,7 +531,7 @@ Partial Public Class BaseControl
         Dim rc As Rectangle = Me.ClientRectangle
         rc.Width -= 1
         rc.Height -= 1
-        Using borderPen As New Pen(If(isFocused, ProfessionalColors.ButtonPressedBorder, BorderColor), Math.Max(1, BorderSize))
+        Using borderPen As New Pen(If(isFocused, ProfessionalColors.ButtonPressedBorder, BorderColor), System.Math.Max(1, BorderSize))
             Select Case Me.ImpactBorderStyle
                 Case ImpactBorderStyle.Underline
                     e.Graphics.DrawLine(borderPen, 0, rc.Bottom, rc.Right, rc.Bottom)
@@ -542,7 +542,7 @@ Partial Public Class BaseControl
                     If _roundedPath Is Nothing OrElse _roundedPathRect <> rc OrElse _roundedPathRadius <> CornerDiameter Then
                         If _roundedPath IsNot Nothing Then _roundedPath.Dispose()
                         _roundedPath = New Drawing2D.GraphicsPath()
-                        Dim d As Integer = Math.Max(1, Math.Min(CornerDiameter * 2, Math.Min(rc.Width, rc.Height)))
+                        Dim d As Integer = System.Math.Max(1, System.Math.Min(CornerDiameter * 2, System.Math.Min(rc.Width, rc.Height)))
                         _roundedPath.AddArc(rc.X, rc.Y, d, d, 180, 90)
                         _roundedPath.AddArc(rc.Right - d, rc.Y, d, d, 270, 90)
                         _roundedPath.AddArc(rc.Right - d, rc.Bottom - d, d, d, 0, 90)

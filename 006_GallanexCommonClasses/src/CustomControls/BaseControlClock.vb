@@ -1974,9 +1974,9 @@ Partial Public Class BaseControlClock
             ' 25.5. The default border colour (141, 179, 226) becomes (116, 154, 200), because the
             ' Integer conversion rounds halves to even. Math.Min caps each channel at 255, the IIf
             ' calls below floor it at 0, and alpha is kept.
-            Dim RedLighten As Integer = Math.Min(255, inColor.R + (255 * inAmount))
-            Dim GreenLighten As Integer = Math.Min(255, inColor.G + (255 * inAmount))
-            Dim BlueLighten As Integer = Math.Min(255, inColor.B + (255 * inAmount))
+            Dim RedLighten As Integer = System.Math.Min(255, inColor.R + (255 * inAmount))
+            Dim GreenLighten As Integer = System.Math.Min(255, inColor.G + (255 * inAmount))
+            Dim BlueLighten As Integer = System.Math.Min(255, inColor.B + (255 * inAmount))
 
             Return Color.FromArgb(inColor.A, IIf(RedLighten > 0, RedLighten, 0), IIf(GreenLighten > 0, GreenLighten, 0), IIf(BlueLighten > 0, BlueLighten, 0))
 

@@ -359,7 +359,7 @@ Public Class LinkContactFields
                 ' exact upper-case names select these branches. COMPANY, GROUP and OPPORTUNITY do
                 ' nothing in either Select.
                 Case "CONTACT" 'Entity is current Contact
-                    Dim cContactList As ContactList
+                    Dim cContactList As Act.Framework.Contacts.ContactList
                     'check to see if the user wants to use the picker or return all contacts.
                     Dim ShowpickerIfCurrentContact As Boolean = False
                     cContactList = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, Nothing, "Contact", ShowpickerIfCurrentContact, False, False, GallanexEnumorators.ApplicationMode.Impact)
@@ -731,7 +731,7 @@ Public Class LinkContactFields
             ' PRODUCTPREFERENCES is declared Object, so this assignment is late-bound and checked
             ' only at run time.
             PRODUCTPREFERENCES.CurrentDatabaseName = CurrentDBName
-            Dim LookupProduct As New Gallanex.Common.Views.frmSetProducts(HostApplication, HostFramework, Nothing, PRODUCTPREFERENCES, 0, ApplicationMode)
+            Dim LookupProduct As New Gallanex.Common.Views.frmSetProducts(HostApplication, HostFramework, Nothing, PRODUCTPREFERENCES, 0)
             If LookupProduct.ShowDialog = DialogResult.OK Then
                 Dim LookupProductChoices = LookupProduct.RowSelected
                 If LookupProductChoices Is Nothing Then

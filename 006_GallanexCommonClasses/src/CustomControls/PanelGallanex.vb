@@ -28,6 +28,9 @@ Public Class PanelGallanex
     Friend WithEvents lblHeaderText As New System.Windows.Forms.Label
     Friend WithEvents lblFooterTotal As New System.Windows.Forms.Label
     Friend WithEvents lblFooterText As Label
+    ' The total strip the derived total and cascade panels build (as 008's copy of this class declares them).
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents pnlTotal As System.Windows.Forms.Panel
 
     Private _RunDesignerWizard As Boolean = True
 

@@ -50,7 +50,7 @@ Namespace CustomControls
                     ' Both sides are upper-cased, so table names match regardless of case.
                     Select Case entityName.ToUpper
                         Case "Contact".ToUpper
-                            For Each cfd As Contacts.ContactFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Contacts, MutableEntities.MutableEntityManager).GetFieldDescriptors
+                            For Each cfd As Act.Framework.Contacts.ContactFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Contacts, MutableEntities.MutableEntityManager).GetFieldDescriptors
                                 ' In VB, comparing a String with Nothing treats Nothing as "", so
                                 ' an empty alias also falls back to DisplayName. The same rule
                                 ' applies in each branch below.
@@ -62,7 +62,7 @@ Namespace CustomControls
                             Next
 
                         Case "Company".ToUpper
-                            For Each ccd As Companies.CompanyFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Companies, MutableEntities.MutableEntityManager).GetFieldDescriptors()
+                            For Each ccd As Act.Framework.Companies.CompanyFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Companies, MutableEntities.MutableEntityManager).GetFieldDescriptors()
                                 If ccd.Alias <> Nothing Then
                                     x.Add(ccd.Alias)
                                 Else
@@ -71,7 +71,7 @@ Namespace CustomControls
                             Next
 
                         Case "Group".ToUpper
-                            For Each ccd As Groups.GroupFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Groups, MutableEntities.MutableEntityManager).GetFieldDescriptors()
+                            For Each ccd As Act.Framework.Groups.GroupFieldDescriptor In DirectCast(CommonPlugin.ACTFM.Groups, MutableEntities.MutableEntityManager).GetFieldDescriptors()
                                 If ccd.Alias <> Nothing Then
                                     x.Add(ccd.Alias)
                                 Else

@@ -59,7 +59,7 @@ Public Class ACTUsersDropDown
     Private _EntityName As String = String.Empty
     <Category("ACT!"), _
      Browsable(True), _
-      TypeConverter(GetType(Gallanex.Common.Classes.ACTTableTypeConverterWithEntity))> Public Property EntityName() As String
+      TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTTableTypeConverterWithEntity))> Public Property EntityName() As String
         Get
             Return _EntityName
         End Get
@@ -161,7 +161,7 @@ Public Class ACTUsersDropDown
     <Browsable(True), _
      Category("ACT!"), _
      Description("Set the ACT! field to bind to"), _
-    TypeConverter(GetType(Gallanex.Common.Classes.ACTCustomTableFieldList))> Public Property ACTField() As String
+    TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTCustomTableFieldList))> Public Property ACTField() As String
         Get
             Return _ACTField
         End Get

@@ -394,6 +394,13 @@ Public Class GallanexEnums
         ListView
         ChartControl
         PivotTable
+        ' The modes Dashboards.v4's components use (numbered apart from the ones above; the components
+        ' store their own codes for them).
+        NULL = -2
+        Gridex = 3
+        Chart = 4
+        PivotGrid = 5
+        PivotChart = 6
     End Enum
 
     Public Enum ActivityStatusMode

@@ -363,7 +363,7 @@ Public Class ACTUsersInvitationList
 
 
             'display all company, division users, teams not just the invited ones and show which ones were invited
-            usrAppointmentInvitationStatus.PopulateGrid(Me.HostApplication, Me.HostFramework, CType(FindForm, Gallanex.Common.Views.frmSubEntityItemEditGallanexActivities).Activity, Me.ShowAllUsers, Me)
+            usrAppointmentInvitationStatus.PopulateGrid(Me.HostApplication, Me.HostFramework, CType(FindForm, frmSubEntityItemEditGallanexActivities).Activity, CBool(Me.ShowAllUsers), Me)
         Catch ex As Exception
             LogError.Write(ex, "ACTUsersInvitationList:RefreshUI")
 

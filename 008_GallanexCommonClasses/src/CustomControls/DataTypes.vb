@@ -7,5 +7,12 @@ Namespace CustomControls
         DecimalType
         Currency
         DateType
+        TextString
+        [String]
+        [Char]
+        EmailAddress
+        Numeric
+        Text
+        Varchar
     End Enum
 End Namespace

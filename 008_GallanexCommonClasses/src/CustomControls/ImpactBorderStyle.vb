@@ -10,5 +10,18 @@ Namespace CustomControls
         Rounded = 3
         Colorfull = 4
         Indicator = 5
+        AllBorders = 6
+        bsLine = 7
+        Border_ActiveFocus = 8
+        BothBorders = 9
+        FULL = 10
+        FromUp = 11
+        FullBorder = 12
+        None = 13
+        OutLook = 14
+        Square = 15
+        Vista = 16
+        CustomImpact2 = 17
+        ActBlack = 18
     End Enum
 End Namespace

@@ -2,9 +2,11 @@ Imports Act.Framework
 Imports Act.Framework.CustomEntities
 Namespace CustomControls
 ''' <summary>
-''' The short names the entry controls call (ck in 005's copies, ei in 006's, bp in 008's): the
+''' The short names the entry controls call (ck in 005's copies, ei in 006's, bp, SetText, Apply,
+''' SetComboBox and SetControlAttributes in 008's and the product forms): the
 ''' custom-field-descriptor overload of SetAttributesMethod (SetAttributes.vb); bi (007's web
-''' controls, four arguments): SetValue of 007's copy of the class (CustomProperty.vb).
+''' controls) and SetControlAttributes with four arguments (007's frmReplace): SetValue of 007's copy
+''' of the class (CustomProperty.vb).
 ''' </summary>
 Partial Friend Class SetAttributes
     Public Shared Sub bi(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex))
@@ -17,6 +19,26 @@ Partial Friend Class SetAttributes
 
     Public Shared Sub ei(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)
         SetAttributesMethod(HostFramework, sender, FieldDescriptor, EntityManager, EntityDescriptor)
+    End Sub
+
+    Public Shared Sub SetText(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)
+        SetAttributesMethod(HostFramework, sender, FieldDescriptor, EntityManager, EntityDescriptor)
+    End Sub
+
+    Public Shared Sub Apply(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)
+        SetAttributesMethod(HostFramework, sender, FieldDescriptor, EntityManager, EntityDescriptor)
+    End Sub
+
+    Public Shared Sub SetComboBox(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)
+        SetAttributesMethod(HostFramework, sender, FieldDescriptor, EntityManager, EntityDescriptor)
+    End Sub
+
+    Public Shared Sub SetControlAttributes(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)
+        SetAttributesMethod(HostFramework, sender, FieldDescriptor, EntityManager, EntityDescriptor)
+    End Sub
+
+    Public Shared Sub SetControlAttributes(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex))
+        SetValue(HostFramework, sender, FieldDescriptor, EntityManager)
     End Sub
 
     Public Shared Sub bp(ByVal HostFramework As ActFramework, ByVal sender As Object, ByVal FieldDescriptor As CustomEntityFieldDescriptor, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityDescriptor As CustomEntityDescriptor)

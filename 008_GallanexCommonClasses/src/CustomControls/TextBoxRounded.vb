@@ -9,7 +9,6 @@ Namespace CustomControls
 
         Private _dataType As DataTypes = DataTypes.Character
         Private _labelText As String = String.Empty
-        Private _hasPickList As Boolean
 
         Public Event ValueChanged As EventHandler
 
@@ -62,24 +61,6 @@ Namespace CustomControls
             End Get
             Set(value As Date)
                 If _dataType = DataTypes.DateType Then Me.TextBox1.Text = If(value = Nothing, String.Empty, value.ToShortDateString())
-            End Set
-        End Property
-
-        Public Property isReadOnly As Boolean
-            Get
-                Return Me.TextBox1.ReadOnly
-            End Get
-            Set(value As Boolean)
-                Me.TextBox1.ReadOnly = value
-            End Set
-        End Property
-
-        Public Property hasPickList As Boolean
-            Get
-                Return _hasPickList
-            End Get
-            Set(value As Boolean)
-                _hasPickList = value
             End Set
         End Property
 

@@ -437,7 +437,7 @@ Namespace CustomControlsWeb
                 ' miss leaves it Nothing and the next call tries again.
                 If Not ACTFieldDescriptor Is Nothing Then
 
-                    Set_Attributes_Gallanex(HostFramework, Me, ACTFieldDescriptor, _
+                    Gallanex.Common.Classes.CustomControls.SetAttributes.SetText(HostFramework, Me, ACTFieldDescriptor, _
                                            EntityManager, EntityDescriptor)
 
 

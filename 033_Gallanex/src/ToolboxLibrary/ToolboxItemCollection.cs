@@ -1,4 +1,5 @@
 using System;
+using System.Drawing.Design;
 using System.Collections;
 using System.Collections.Generic;
 

@@ -11,7 +11,8 @@ namespace Gallanex.UI.Designer.Loader
 {
     /// <summary>
     /// Loads a design surface from a form layout file and writes it back, in the layout format
-    /// FormLayoutSync applies to the live forms: &lt;DOCUMENT_ELEMENT&gt; holding
+    /// FormLayoutSync applies to the live forms: the file holds the &lt;Object&gt; elements alone
+    /// (FormLayoutSync wraps them in &lt;DOCUMENT_ELEMENT&gt; when it reads them):
     /// &lt;Object type=".." name=".." children="Controls"&gt; with &lt;Property name=".."&gt;text&lt;/Property&gt;
     /// (the property's TypeConverter text, invariant culture) and the child &lt;Object&gt;s;
     /// components that are not controls follow the root.
@@ -44,7 +45,7 @@ namespace Gallanex.UI.Designer.Loader
             if (fileName != null && File.Exists(fileName))
             {
                 XmlDocument doc = new XmlDocument();
-                doc.Load(fileName);
+                doc.LoadXml("<DOCUMENT_ELEMENT>" + File.ReadAllText(fileName) + "</DOCUMENT_ELEMENT>");
                 XmlElement rootNode = (XmlElement)doc.DocumentElement.SelectSingleNode("Object");
                 if (rootNode == null)
                     throw new InvalidDataException("No <Object> in " + fileName);
@@ -112,14 +113,14 @@ namespace Gallanex.UI.Designer.Loader
         protected override void PerformFlush(IDesignerSerializationManager serializationManager)
         {
             if (fileName == null) return;
-            BuildLayout().Save(fileName);
+            File.WriteAllText(fileName, GetLayoutXml());
             _dirty = false;
         }
 
-        /// <summary>The layout XML of the document as it is now.</summary>
+        /// <summary>The layout XML of the document as it is now: its &lt;Object&gt; elements, as the file holds them.</summary>
         public string GetLayoutXml()
         {
-            return BuildLayout().OuterXml;
+            return BuildLayout().DocumentElement.InnerXml;
         }
 
         private XmlDocument BuildLayout()

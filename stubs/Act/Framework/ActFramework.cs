@@ -29,7 +29,10 @@ namespace Act.Framework
         /// <summary>The notes of the database.</summary>
         public Notes.NoteManager Notes { get; private set; }
         public Histories.HistoryManager Histories { get; private set; }
+        public Associations.AssociationManager Associations { get; private set; }
         public ActivityResources.ActivityResourceManager ActivityResources { get; private set; }
+        /// <summary>The teams of users (calendar teams).</summary>
+        public Teams.TeamManager Teams { get; private set; }
         /// <summary>The logged-on user's preferences.</summary>
         public PreferenceManager Preferences { get; private set; }
         /// <summary>The schema's fields (define, refresh).</summary>
@@ -37,6 +40,12 @@ namespace Act.Framework
         /// <summary>The database lock that schema changes take.</summary>
         public Database.DatabaseManager Database { get; private set; }
         public Database.ActDatabase ActDatabase { get; private set; }
+        /// <summary>The contacts of the framework's current lookup: the stand-in's framework keeps no lookup of its own
+        /// (the main window's is ActApplicationState.CurrentContactList), so all contacts.</summary>
+        public Contacts.ContactList CurrentLookupContactList { get { return Contacts == null ? null : Contacts.GetContacts(null); } }
+
+        /// <summary>The sales processes and their stages.</summary>
+        public Opportunities.StageManager StageManager { get { return Store == null ? null : new Opportunities.StageManager(this); } }
         public Features.FeatureManager Features { get; private set; }
 
         /// <summary>The name of the database logged on to (the data file's name).</summary>
@@ -55,6 +64,35 @@ namespace Act.Framework
 
         private string databaseFile;
 
+        /// <summary>Writes a backup of the database (the data file, GZip-compressed unless compression is None; with
+        /// DatabaseBackupType.Full, the files of its Attachments folder follow it as a copy in a folder beside the backup).
+        /// The stand-in does not encrypt: a password is not applied.</summary>
+        public void BackupDatabase(string backupFile, string password, SupplementalFiles.CompressionType compression,
+            SupplementalFiles.SupplementalFileManager.ProgressEventHandler progress, Act.Framework.Database.DatabaseBackupType backupType)
+        {
+            if (!IsLoggedOn) throw new InvalidOperationException("No database is open.");
+            if (progress != null) progress(new SupplementalFiles.ProgressInfoEventArgs(0, "Backing up " + CurrentDatabase));
+            Store.Save();
+            string dir = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(backupFile));
+            System.IO.Directory.CreateDirectory(dir);
+            if (compression == SupplementalFiles.CompressionType.None)
+                System.IO.File.Copy(databaseFile, backupFile, true);
+            else
+                using (System.IO.FileStream input = System.IO.File.OpenRead(databaseFile))
+                using (System.IO.FileStream output = System.IO.File.Create(backupFile))
+                using (System.IO.Compression.GZipStream zip = new System.IO.Compression.GZipStream(output,
+                    compression == SupplementalFiles.CompressionType.Maximum ? System.IO.Compression.CompressionLevel.Optimal : System.IO.Compression.CompressionLevel.Fastest))
+                    input.CopyTo(zip);
+            if (backupType == Act.Framework.Database.DatabaseBackupType.Full && System.IO.Directory.Exists(SupplementalFileManager.Attachments.Path))
+            {
+                string target = System.IO.Path.Combine(dir, System.IO.Path.GetFileNameWithoutExtension(backupFile) + "-Attachments");
+                System.IO.Directory.CreateDirectory(target);
+                foreach (string f in System.IO.Directory.GetFiles(SupplementalFileManager.Attachments.Path))
+                    System.IO.File.Copy(f, System.IO.Path.Combine(target, System.IO.Path.GetFileName(f)), true);
+            }
+            if (progress != null) progress(new SupplementalFiles.ProgressInfoEventArgs(100, "Backup complete"));
+        }
+
         public bool IsLoggedOn { get { return Store != null; } }
 
         /// <summary>Opens the data file and logs the named user on.</summary>
@@ -68,6 +106,7 @@ namespace Act.Framework
             if (user == null) throw new UnauthorizedAccessException("Unknown user: " + userName);
             Store = store;
             CurrentUser = user;
+            store.CurrentUserID = user.ID;
             CurrentDatabase = System.IO.Path.GetFileNameWithoutExtension(databaseFile);
             this.databaseFile = databaseFile;
             Contacts = new Contacts.ContactManager(this);
@@ -85,7 +124,9 @@ namespace Act.Framework
             CustomEntities = new CustomEntities.CustomEntityDescriptorManager(this);
             Notes = new Notes.NoteManager(this);
             Histories = new Histories.HistoryManager(this);
+            Associations = new Associations.AssociationManager(this);
             ActivityResources = new ActivityResources.ActivityResourceManager(this);
+            Teams = new Teams.TeamManager(this);
             Preferences = new PreferenceManager(this);
             Fields = new Database.FieldDescriptorManager(this);
             Database = new Database.DatabaseManager();

@@ -14,7 +14,7 @@ namespace Act.Framework
 
         internal bool PassesRecord(Record record) { return field == null || Passes(record.Get(field.ColumnName)); }
 
-        public enum Operation { EqualTo, Equals }
+        public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual }
 
         public Operation Comparison { get; private set; }
         public object Value { get; private set; }
@@ -25,8 +25,21 @@ namespace Act.Framework
         protected bool Passes(object fieldValue)
         {
             object want = Value;
-            if (fieldValue != null && want != null && !(want.GetType() == fieldValue.GetType()))
+            if (fieldValue is bool && want != null && !(want is bool))
+            {
+                // a yes/no field compared with 0/1 (or "0"/"1", "true"/"false")
+                string t = want.ToString().Trim();
+                want = t != "0" && t.Length > 0 && !string.Equals(t, "false", StringComparison.OrdinalIgnoreCase);
+            }
+            else if (fieldValue != null && want != null && !(want.GetType() == fieldValue.GetType()))
                 want = Convert.ChangeType(want, fieldValue.GetType());
+            if (Comparison == Operation.NotEqual || Comparison == Operation.NotEquals) return !Equals(fieldValue, want);
+            if (Comparison == Operation.GreaterThanOrEqual)
+            {
+                if (fieldValue is bool) fieldValue = (bool)fieldValue ? 1 : 0;
+                if (want is bool) want = (bool)want ? 1 : 0;
+                return fieldValue != null && want != null && System.Collections.Comparer.DefaultInvariant.Compare(fieldValue, Convert.ChangeType(want, fieldValue.GetType())) >= 0;
+            }
             return Equals(fieldValue, want);
         }
     }

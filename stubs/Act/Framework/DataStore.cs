@@ -11,6 +11,9 @@ namespace Act.Framework
         internal readonly DataSet Data = new DataSet("ActDatabase");
         internal readonly string Path;
 
+        /// <summary>The user logged on to the database (who creates and edits records).</summary>
+        internal Guid CurrentUserID;
+
         internal DataStore(string path)
         {
             Path = path;
@@ -21,7 +24,15 @@ namespace Act.Framework
             AddTable("Opportunity", "Name", "Stage", "Amount:Decimal", "ContactID:Guid");
             AddTable("Activity", "TypeName", "Priority", "StartTime:DateTime", "EndTime:DateTime", "Regarding",
                      "Details", "Location", "IsCleared:Boolean", "IsAlarmed:Boolean", "IsTimeless:Boolean",
-                     "UseAllDayBanner:Boolean", "OrganizerID:Guid", "ContactIDs", "RecurCount:Int32");
+                     "UseAllDayBanner:Boolean", "OrganizerID:Guid", "ContactIDs", "RecurCount:Int32",
+                     // what ActivityTemplate's members keep: links, alarm, invitation, keys, dates, recurrence, attachment
+                     "CompanyIDs", "GroupIDs", "OpportunityIDs", "ResourceIDs", "LeadMinutes:Int32", "IsPrivate:Boolean",
+                     "IsAlarmCleared:Boolean", "IsInvitationAcknowledged:Boolean", "InvitationStatus", "IsEvent:Boolean",
+                     "ExternalId", "SourceId:Guid", "MasterActivityId:Guid", "ActivitySeriesAppliedId:Guid",
+                     "RecurSourceActivityId:Guid", "CreateDate:DateTime", "EditDate:DateTime", "CreatorID:Guid",
+                     "BannerColor:Int32", "OriginalTime:DateTime", "RecurPeriod", "RecurDayType", "RecurDayKind", "RecurDay:Int32",
+                     "RecurFreq:Int32", "RecurMonth:Int32", "RecurModifier", "RecurEndDate:DateTime", "RecurEndless:Boolean",
+                     "AttachmentFile", "AttachmentName");
             AddTable("ActivityType", "Name");
             AddTable("Priority", "Name");
             AddTable("Field", "Table", "Column", "DisplayName", "Alias", "DataType");

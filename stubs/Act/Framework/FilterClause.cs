@@ -10,6 +10,11 @@ namespace Act.Framework
 
         public FilterClause(IFilterCriteria[] filters, LogicalConnector connector) { this.filters = filters; this.connector = connector; }
 
+        /// <summary>The filters joined by And.</summary>
+        public FilterClause(IFilterCriteria[] filters) : this(filters, LogicalConnector.And) { }
+        /// <summary>A clause of one filter.</summary>
+        public FilterClause(IFilterCriteria filter) : this(new[] { filter }, LogicalConnector.And) { }
+
         public string GetClause()
         {
             var parts = new System.Collections.Generic.List<string>();
@@ -43,6 +48,8 @@ namespace Act.Framework
             if (clause != null) return clause.Passes(record);
             ComparisonFilterCriteria comparison = f as ComparisonFilterCriteria;
             if (comparison != null) return comparison.PassesRecord(record);
+            DateFilterCriteria dates = f as DateFilterCriteria;
+            if (dates != null) return dates.PassesRecord(record);
             return true;
         }
     }

@@ -37,6 +37,17 @@ namespace Act.Framework
 
         internal void Set(string field, object value) { Pending[field] = value; }
 
+        /// <summary>Whether this record's list of IDs (a comma-separated field such as ContactIDs) or ID field holds the id.</summary>
+        internal bool LinksTo(string idsField, Guid id)
+        {
+            object v = Get(idsField);
+            if (v is Guid) return (Guid)v == id;
+            if (v == null || id == Guid.Empty) return false;
+            foreach (string part in v.ToString().Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries))
+                if (string.Equals(part.Trim(), id.ToString(), StringComparison.OrdinalIgnoreCase)) return true;
+            return false;
+        }
+
         /// <summary>Raised after the record is written to the data file.</summary>
         internal event EventHandler Saved;
 

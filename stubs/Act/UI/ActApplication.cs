@@ -27,21 +27,41 @@ namespace Act.UI
 
         public event EventHandler AfterLogon;
         public event EventHandler BeforeLogoff;
+
+        /// <summary>Raised after the database is closed by Logoff.</summary>
+        public event EventHandler AfterLogoff;
         public event EventHandler CurrentViewChanged;
         public event ViewEventHandler ViewLoaded;
 
         public Act.Framework.ActFramework ActFramework { get; private set; }
         public ActApplicationState ApplicationState { get; private set; }
         public ActExplorer Explorer { get; private set; }
-        public Control CurrentView { get; private set; }
+        public ActView CurrentView { get; private set; }
+        /// <summary>The text of the centre panel of the main window's status bar (the host sets it; empty until then).</summary>
+        public string StatusBarTextCenter { get; set; } = "";
+
         public string CurrentViewName { get { ActView v = CurrentView as ActView; return v == null ? "" : v.ViewName; } }
 
         public UIResourceManager UIResourceManager { get; private set; }
         public UIDashboardManager UIDashboardManager { get; private set; }
         public UIReportManager UIReportManager { get; private set; }
         public UIActivityManager UIActivityManager { get; private set; }
+
+        private readonly UIEmailManager uiEmailManager = new UIEmailManager();
+
+        /// <summary>The host's e-mail of records.</summary>
+        public UIEmailManager UIEmailManager { get { return uiEmailManager; } }
+
+        /// <summary>One of ACT!'s dialogs by its interface's name (Act.UI.IClearActivityDialog); null for one the stand-in has not.</summary>
+        public object GetDialog(string name)
+        {
+            if (name == "Act.UI.IClearActivityDialog") return new ClearActivityDialog();
+            return null;
+        }
         public UICompanyManager UICompanyManager { get; private set; }
         public UIContactManager UIContactManager { get; private set; }
+        public UIHistoryManager UIHistoryManager { get; private set; }
+        public UINoteManager UINoteManager { get; private set; }
         public UIGroupManager UIGroupManager { get; private set; }
         public UIOpportunityManager UIOpportunityManager { get; private set; }
         public UILookupManager UILookupManager { get; private set; }
@@ -61,7 +81,16 @@ namespace Act.UI
             {
                 EventHandler h = entity == "Contact" ? CurrentContactChanged : entity == "Company" ? CurrentCompanyChanged
                     : entity == "Group" ? CurrentGroupChanged : CurrentOpportunityChanged;
-                if (h != null) h(this, EventArgs.Empty);
+                // As for AfterLogon: a plug-in's handler that fails is reported and the others go on.
+                if (h != null)
+                    foreach (EventHandler handler in h.GetInvocationList())
+                        try { handler(this, EventArgs.Empty); }
+                        catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".Current" + entity + "Changed: " + ex.Message); }
+                if (entity == "Opportunity" && CurrentOpportunityPresentationChanged != null) CurrentOpportunityPresentationChanged(this, EventArgs.Empty);
+            };
+            ApplicationState.CurrentChanging += delegate (string entity)
+            {
+                if (entity == "Opportunity" && CurrentOpportunityChanging != null) CurrentOpportunityChanging(this, EventArgs.Empty);
             };
             Explorer = new ActExplorer();
             UIResourceManager = new UIResourceManager(this);
@@ -70,6 +99,8 @@ namespace Act.UI
             UIActivityManager = new UIActivityManager(this);
             UICompanyManager = new UICompanyManager(this);
             UIContactManager = new UIContactManager(this);
+            UIHistoryManager = new UIHistoryManager(this);
+            UINoteManager = new UINoteManager(this);
             UIGroupManager = new UIGroupManager(this);
             UIOpportunityManager = new UIOpportunityManager(this);
             UILookupManager = new UILookupManager(this);
@@ -230,6 +261,10 @@ namespace Act.UI
         public event EventHandler CurrentCompanyChanged;
         public event EventHandler CurrentGroupChanged;
         public event EventHandler CurrentOpportunityChanged;
+        /// <summary>Raised before the current opportunity becomes another one.</summary>
+        public event EventHandler CurrentOpportunityChanging;
+        /// <summary>Raised after the current opportunity changed, once the opportunity view shows it.</summary>
+        public event EventHandler CurrentOpportunityPresentationChanged;
 
         /// <summary>Raised when the main window begins to close.</summary>
         public event EventHandler UIClosing;
@@ -246,6 +281,7 @@ namespace Act.UI
         /// <summary>Logs on to a data file as a user: opens the records, raises AfterLogon and shows the contact detail view.</summary>
         public void Logon(string databaseFile, string userName, string password)
         {
+            PADFileToOpen = databaseFile;
             ActFramework.LogOn(databaseFile, userName, password);
             ActFramework.Activities.Changed += delegate { if (CurrentViewName == "Act.UI.ICalendarView" || CurrentViewName == "Act.UI.ITaskView") RefreshView(CurrentViewName); };
             ApplicationState.CurrentCompany = First(ActFramework.Companies.GetAll());
@@ -266,11 +302,15 @@ namespace Act.UI
         }
 
         /// <summary>Raises BeforeLogoff and closes the database.</summary>
+        /// <summary>The database (.pad) file the application opens: the one of the last Logon.</summary>
+        public string PADFileToOpen { get; set; }
+
         public void Logoff()
         {
             if (BeforeLogoff != null) BeforeLogoff(this, EventArgs.Empty);
             ActFramework.LogOff();
             SetView(null);
+            if (AfterLogoff != null) AfterLogoff(this, EventArgs.Empty);
         }
 
         private static T First<T>(List<T> list) where T : class { return list.Count > 0 ? list[0] : null; }
@@ -297,11 +337,14 @@ namespace Act.UI
         {
             ActView view = new ActView(this, viewName);
             SetView(view);
-            if (ViewLoaded != null) ViewLoaded(this, new ViewEventArgs(view));
+            if (ViewLoaded != null)
+                foreach (ViewEventHandler handler in ViewLoaded.GetInvocationList())
+                    try { handler(this, new ViewEventArgs(view)); }
+                    catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".ViewLoaded: " + ex.Message); }
             if (CurrentViewChanged != null) CurrentViewChanged(this, EventArgs.Empty);
         }
 
-        private void SetView(Control view)
+        private void SetView(ActView view)
         {
             viewPanel.Controls.Clear();
             if (CurrentView != null) CurrentView.Dispose();
@@ -314,6 +357,12 @@ namespace Act.UI
         public void RefreshView(string viewName)
         {
             if (CurrentView != null && viewName == CurrentViewName) SetView(new ActView(this, viewName));
+        }
+
+        /// <summary>Shows the current view again from the records.</summary>
+        public void RefreshLoadedViews()
+        {
+            if (CurrentView != null) RefreshView(CurrentViewName);
         }
     }
 }

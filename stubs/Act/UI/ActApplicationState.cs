@@ -4,9 +4,9 @@ namespace Act.UI
 {
     public class ActApplicationState
     {
-        public Act.Framework.Contacts.Contact CurrentContact { get { return contact; } internal set { Set(ref contact, value, "Contact"); } }
-        public Act.Framework.Companies.Company CurrentCompany { get { return company; } internal set { Set(ref company, value, "Company"); } }
-        public Act.Framework.Groups.Group CurrentGroup { get { return group; } internal set { Set(ref group, value, "Group"); } }
+        public Act.Framework.Contacts.Contact CurrentContact { get { return contact; } set { Set(ref contact, value, "Contact"); } }
+        public Act.Framework.Companies.Company CurrentCompany { get { return company; } set { Set(ref company, value, "Company"); } }
+        public Act.Framework.Groups.Group CurrentGroup { get { return group; } set { Set(ref group, value, "Group"); } }
         public Act.Framework.Opportunities.Opportunity CurrentOpportunity { get { return opportunity; } set { Set(ref opportunity, value, "Opportunity"); } }
         private Act.Framework.Contacts.Contact contact;
         private Act.Framework.Companies.Company company;
@@ -17,15 +17,36 @@ namespace Act.UI
         /// current record becomes another one; the main window raises its Current...Changed events.</summary>
         internal event System.Action<string> CurrentChanged;
 
+        /// <summary>Raised with the entity's name before its current record becomes another one.</summary>
+        internal event System.Action<string> CurrentChanging;
+
         private void Set<T>(ref T field, T value, string entity) where T : class
         {
             if (object.ReferenceEquals(field, value)) return;
+            if (CurrentChanging != null) CurrentChanging(entity);
             field = value;
             if (CurrentChanged != null) CurrentChanged(entity);
         }
 
         /// <summary>The companies, groups and opportunities of their current lookups (none until one is made).</summary>
-        public Act.Framework.Companies.CompanyList CurrentCompanyList { get; internal set; }
+        public Act.Framework.Companies.CompanyList CurrentCompanyList { get; set; }
+
+        /// <summary>The current company lookup (a UILookupManager.SimpleCompanyQuery or a query of another kind).</summary>
+        public object CurrentCompanyQuery { get; set; }
+
+        /// <summary>Makes a list of companies the current company lookup (its first company the current one).</summary>
+        public void SetCurrentCompanyList(Act.Framework.Companies.CompanyList list, object query, bool keepCurrentCompany)
+        {
+            CurrentCompanyList = list;
+            CurrentCompanyQuery = query;
+            if (!keepCurrentCompany && list != null && list.Count > 0) CurrentCompany = list[0];
+        }
+
+        /// <summary>The company of the company detail view, as a list (empty without a current company).</summary>
+        public Act.Framework.Companies.CompanyList CurrentCompanyDetailList
+        {
+            get { return company == null ? new Act.Framework.Companies.CompanyList() : new Act.Framework.Companies.CompanyList(new[] { company }); }
+        }
         public Act.Framework.Groups.GroupList CurrentGroupList { get; internal set; }
         public Act.Framework.Opportunities.OpportunityList CurrentOpportunities { get; internal set; }
 
@@ -54,11 +75,17 @@ namespace Act.UI
             SetCurrentContactList(list, query, false);
         }
 
+        /// <summary>The handler of LayoutChanged, LayoutLoading and LayoutLoaded.</summary>
+        public delegate void LayoutChangeHandler(Act.UI.LayoutDesigner.LayoutFileInfo layoutFileInfo);
+
+        /// <summary>The handler of LayoutChanging, which may cancel the change.</summary>
+        public delegate void LayoutChangingHandler(Act.UI.LayoutDesigner.LayoutFileInfo layoutFileInfo, System.ComponentModel.CancelEventArgs e);
+
         /// <summary>Raised around a change of the detail view's layout (the stand-in keeps one layout, so none is raised yet).</summary>
-        public event LayoutChangingEventHandler LayoutChanging;
-        public event LayoutEventHandler LayoutChanged;
-        public event LayoutEventHandler LayoutLoading;
-        public event LayoutEventHandler LayoutLoaded;
+        public event LayoutChangingHandler LayoutChanging;
+        public event LayoutChangeHandler LayoutChanged;
+        public event LayoutChangeHandler LayoutLoading;
+        public event LayoutChangeHandler LayoutLoaded;
 
         internal ActApplicationState() { }
     }

@@ -1,4 +1,4 @@
-// Part of the ACT! stand-in (no ACT! type of this name): a view of the main window (contact detail,
+// Part of the ACT! stand-in (no ACT! type of this name; ActApplication.CurrentView is one): a view of the main window (contact detail,
 // lists, calendar, task list ...), known by the name of the ACT! view interface it stands for. Lists show
 // the records in a grid; the detail view edits the current record's fields (saved by its Update()).
 using System;
@@ -9,8 +9,11 @@ using Act.Framework;
 
 namespace Act.UI
 {
-    internal class ActView : UserControl, ICalendarView, IView
+    public class ActView : UserControl, ICalendarView, IView
     {
+        /// <summary>The view's window state: the views fill ACT!'s main window, so it is that window's.</summary>
+        public FormWindowState WindowState { get { Form f = FindForm(); return f == null ? FormWindowState.Normal : f.WindowState; } }
+
         internal readonly string ViewName;
         private readonly CalendarViewMode mode;
 
@@ -48,9 +51,9 @@ namespace Act.UI
                 // differs per view; companies and groups hold the layout in a split container).
                 Name = viewName.Replace("Act.UI.I", "");
                 TabControl tabs = new TabControl { Name = "Tabs", Dock = DockStyle.Fill };
-                tabs.TabPages.Add("Notes");
-                tabs.TabPages.Add("History");
-                tabs.TabPages.Add("Activities");
+                tabs.TabPages.Add("notesTab", "Notes");      // named as ACT!'s tabs are
+                tabs.TabPages.Add("historyTab", "History");
+                tabs.TabPages.Add("activitiesTab", "Activities");
                 Splitter split = new Splitter { Name = viewName == "Act.UI.IContactDetailView" ? "Split" : viewName == "Act.UI.IOpportunityView" ? "splitter" : "splitter1", Dock = DockStyle.Top };
                 Controls.Add(tabs);
                 Controls.Add(split);

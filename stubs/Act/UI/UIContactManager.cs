@@ -9,5 +9,15 @@ namespace Act.UI
 
         public void ShowDetailView() { app.ShowView("Act.UI.IContactDetailView"); }
         public void ShowListView() { app.ShowView("Act.UI.IContactListView"); }
+
+        /// <summary>Makes all contacts the current lookup and shows them.</summary>
+        public void ShowAllContacts() { app.SetContactLookup(null); }
+
+        /// <summary>Makes the contact the current one and shows it in the contact detail view.</summary>
+        public void ShowContact(Act.Framework.Contacts.Contact contact)
+        {
+            app.ApplicationState.CurrentContact = contact;
+            ShowDetailView();
+        }
     }
 }

@@ -6,14 +6,47 @@ namespace Act.UI
     public class UILookupManager
     {
         /// <summary>A lookup of all contacts (the one current after logon).</summary>
-        public class SimpleContactQuery
+        public class SimpleContactQuery : Act.Framework.Contacts.IContactSource
         {
-            internal SimpleContactQuery() { }
+            /// <summary>What the contact lookup holds.</summary>
+            public enum ContactQueryType { All = 0, Any = 1, SimpleContacts = 2, Defined = 3, Other = 4, AllContacts = 5, ScheduledToContact = 6 }
+
+            public SimpleContactQuery() { QueryType = ContactQueryType.All; }
+
+            /// <summary>A lookup of the criteria (Nothing for none) and kind.</summary>
+            public SimpleContactQuery(Act.Framework.Lookups.Criteria[] criteria, ContactQueryType queryType) { Criteria = criteria; QueryType = queryType; }
+
+            public Act.Framework.Lookups.Criteria[] Criteria { get; private set; }
+            public ContactQueryType QueryType { get; private set; }
+        }
+
+        /// <summary>A company lookup: its criteria and kind.</summary>
+        public class SimpleCompanyQuery
+        {
+            /// <summary>What the company lookup holds.</summary>
+            public enum CompanyQueryType { AllCompanies = 0, AllRecentCompanies = 1 }
+
+            public SimpleCompanyQuery(Act.Framework.Lookups.Criteria[] criteria, object source, CompanyQueryType queryType) { Criteria = criteria; Source = source; QueryType = queryType; }
+
+            public Act.Framework.Lookups.Criteria[] Criteria { get; private set; }
+            public object Source { get; private set; }
+            public CompanyQueryType QueryType { get; private set; }
         }
 
         private readonly ActApplication app;
 
         internal UILookupManager(ActApplication app) { this.app = app; }
+
+        /// <summary>Makes the tagged contacts of the list (all of them where none is tagged) the current
+        /// contact lookup, the first of them the current contact.</summary>
+        public void LookupContactsSelected(object sender, Act.Framework.Contacts.ContactList contacts)
+        {
+            if (contacts == null) return;
+            var tagged = contacts.Items.FindAll(c => contacts.TaggedEntities.Contains(c.ID));
+            if (tagged.Count == 0) tagged = contacts.Items;
+            app.ApplicationState.SetCurrentContactList(new Act.Framework.Contacts.ContactList(tagged),
+                new SimpleContactQuery(null, SimpleContactQuery.ContactQueryType.SimpleContacts), false);
+        }
 
         /// <summary>Makes all companies the current company lookup (its first one the current company).</summary>
         public void LookupAllCompanies()
@@ -48,7 +81,7 @@ namespace Act.UI
                 field.Items.AddRange(new object[] { "FullName", "Company", "City", "Phone", "Email" });
                 field.SelectedIndex = 0;
                 TextBox value = new TextBox { Name = "txtValue", Left = 140, Top = 12, Width = 175 };
-                if (criteria != null && criteria.Length > 0) { field.SelectedItem = criteria[0].FieldName; value.Text = criteria[0].Value; }
+                if (criteria != null && criteria.Length > 0) { field.SelectedItem = criteria[0].FieldName; value.Text = criteria[0].Text; }
                 Button ok = new Button { Name = "btnOK", Text = "OK", Left = 150, Top = 70, DialogResult = DialogResult.OK };
                 Button cancel = new Button { Text = "Cancel", Left = 235, Top = 70, DialogResult = DialogResult.Cancel };
                 f.Controls.AddRange(new Control[] { field, value, ok, cancel });

@@ -10,6 +10,8 @@ namespace Act.UI
         public void ShowOpportunityDetailView(string opportunity) { app.ShowView("Act.UI.IOpportunityView"); }
         public void ShowOpportunityView(string opportunity) { app.ShowView("Act.UI.IOpportunityListView"); }
 
+        public void ShowListView() { app.ShowView("Act.UI.IOpportunityListView"); }
+
         /// <summary>Makes the opportunity the current one and shows it in the opportunity view.</summary>
         public void ShowOpportunity(Act.Framework.Opportunities.Opportunity opportunity) { app.ApplicationState.CurrentOpportunity = opportunity; app.ShowView("Act.UI.IOpportunityView"); }
     }

@@ -5,6 +5,8 @@ namespace DevComponents.DotNetBar
     {
         public eColorSchemePart BackColor2SchemePart { get; set; }
         public System.Drawing.Color BackColor { get; set; }
+        /// <summary>The second colour of the background gradient (from BackColor, at BackColorGradientAngle).</summary>
+        public System.Drawing.Color BackColor2 { get; set; }
         public System.Drawing.Color BorderBottomColor { get; set; }
         public System.Drawing.Color BorderColor { get; set; }
         public System.Drawing.Color BorderTopColor { get; set; }

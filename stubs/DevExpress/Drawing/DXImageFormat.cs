@@ -21,7 +21,7 @@ namespace DevExpress.Drawing
             return format == null ? null : new DXImageFormat(format);
         }
 
-        public static explicit operator System.Drawing.Imaging.ImageFormat(DXImageFormat format)
+        public static implicit operator System.Drawing.Imaging.ImageFormat(DXImageFormat format)
         {
             return format == null ? null : format.format;
         }

@@ -6,7 +6,20 @@ namespace DevExpress.LookAndFeel
         public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
         public bool UseDefaultLookAndFeel { get; set; } = true;
 
+        /// <summary>The skin's name, as set.</summary>
+        public string SkinName { get; set; }
+
         /// <summary>True: drawn in the Windows theme.</summary>
         public bool UseWindowsXPTheme { get; set; }
+
+        /// <summary>Takes the other look-and-feel's style, skin and theme settings.</summary>
+        public void Assign(UserLookAndFeel source)
+        {
+            if (source == null) return;
+            Style = source.Style;
+            UseDefaultLookAndFeel = source.UseDefaultLookAndFeel;
+            SkinName = source.SkinName;
+            UseWindowsXPTheme = source.UseWindowsXPTheme;
+        }
     }
 }

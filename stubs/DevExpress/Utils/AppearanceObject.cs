@@ -28,10 +28,37 @@ namespace DevExpress.Utils
             set { foreColor = value; Options.UseForeColor = !value.IsEmpty; }
         }
 
+        private System.Drawing.Color borderColor = System.Drawing.Color.Empty;
+
+        public System.Drawing.Color BorderColor
+        {
+            get { return borderColor; }
+            set { borderColor = value; Options.UseBorderColor = !value.IsEmpty; }
+        }
+
         public System.Drawing.Font Font
         {
             get { return font; }
             set { font = value; Options.UseFont = value != null; }
+        }
+
+        /// <summary>Takes the other appearance's colours, font, text layout and which of them are in use.</summary>
+        public void Assign(AppearanceObject source)
+        {
+            if (source == null) return;
+            backColor = source.backColor;
+            BackColor2 = source.BackColor2;
+            foreColor = source.foreColor;
+            borderColor = source.borderColor;
+            font = source.font;
+            Options.UseBackColor = source.Options.UseBackColor;
+            Options.UseForeColor = source.Options.UseForeColor;
+            Options.UseFont = source.Options.UseFont;
+            Options.UseTextOptions = source.Options.UseTextOptions;
+            Options.UseBorderColor = source.Options.UseBorderColor;
+            TextOptions.HAlignment = source.TextOptions.HAlignment;
+            TextOptions.VAlignment = source.TextOptions.VAlignment;
+            TextOptions.WordWrap = source.TextOptions.WordWrap;
         }
     }
 }

@@ -1,9 +1,12 @@
 // Stands in for DevExpress.XtraBars.BarEditItem (outside code that can't be had): a bar item that keeps its caption and raises ItemClick.
 namespace DevExpress.XtraBars
 {
-    public class BarEditItem
+    public class BarEditItem : BarItem
     {
-        public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
-        public string Caption { get; set; }
+        /// <summary>The repository item (editor settings) the item edits with, as set.</summary>
+        public object Edit { get; set; }
+
+        /// <summary>The value shown in the item's editor.</summary>
+        public object EditValue { get; set; }
     }
 }

@@ -1,9 +1,10 @@
 // Stands in for DevExpress.XtraBars.BarListItem (outside code that can't be had): a bar item that keeps its caption and raises ItemClick.
 namespace DevExpress.XtraBars
 {
-    public class BarListItem
+    public class BarListItem : BarItem
     {
-        public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
-        public string Caption { get; set; }
+        /// <summary>The texts the list shows.</summary>
+        public System.Collections.ArrayList Strings { get; } = new System.Collections.ArrayList();
+
     }
 }

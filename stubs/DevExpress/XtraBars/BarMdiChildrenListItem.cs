@@ -1,9 +1,7 @@
 // Stands in for DevExpress.XtraBars.BarMdiChildrenListItem (outside code that can't be had): a bar item that keeps its caption and raises ItemClick.
 namespace DevExpress.XtraBars
 {
-    public class BarMdiChildrenListItem
+    public class BarMdiChildrenListItem : BarItem
     {
-        public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
-        public string Caption { get; set; }
     }
 }

@@ -1,9 +1,7 @@
 // Stands in for DevExpress.XtraBars.BarToggleSwitchItem (outside code that can't be had): a bar item that keeps its caption and raises ItemClick.
 namespace DevExpress.XtraBars
 {
-    public class BarToggleSwitchItem
+    public class BarToggleSwitchItem : BarItem
     {
-        public event System.EventHandler<DevExpress.XtraBars.ItemClickEventArgs> ItemClick;
-        public string Caption { get; set; }
     }
 }

@@ -3,5 +3,10 @@ namespace DevExpress.XtraBars
 {
     public class ItemClickEventArgs : System.EventArgs
     {
+        public ItemClickEventArgs() { }
+        public ItemClickEventArgs(BarItem item) { Item = item; }
+
+        /// <summary>The item clicked.</summary>
+        public BarItem Item { get; }
     }
 }

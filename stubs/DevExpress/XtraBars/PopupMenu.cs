@@ -3,5 +3,11 @@ namespace DevExpress.XtraBars
 {
     public class PopupMenu : System.ComponentModel.Component
     {
+        public PopupMenu() { }
+
+        /// <summary>A menu of the manager's form.</summary>
+        public PopupMenu(BarManager manager) { this.manager = manager; }
+
+        private readonly BarManager manager;
     }
 }

@@ -15,5 +15,12 @@ namespace DevExpress.XtraCharts
         /// <summary>The summary of the values that share an argument, e.g. COUNT().</summary>
         public string SummaryFunction { get; set; }
         public bool ShowInLegend { get; set; } = true;
+        public ScaleType ValueScaleType { get; set; }
+        public ValueDataMemberCollection ValueDataMembers { get; } = new ValueDataMemberCollection();
+        public PointOptions PointOptions { get; } = new PointOptions();
+        public PointOptions LegendPointOptions { get; } = new PointOptions();
+
+        /// <summary>The view of the series' ViewType.</summary>
+        public SeriesViewBase View { get { return new SeriesViewBase(ViewType); } }
     }
 }

@@ -15,6 +15,15 @@ namespace DevExpress.XtraEditors
             set { Text = value == null || value is System.DBNull ? string.Empty : System.Convert.ToString(value); }
         }
 
+        /// <summary>Raised when the drop-down closes (the checked entries are taken).</summary>
+        public event DevExpress.XtraEditors.Controls.ClosedEventHandler Closed;
+
+        protected override void OnDropDownClosed(System.EventArgs e)
+        {
+            base.OnDropDownClosed(e);
+            if (Closed != null) Closed(this, new DevExpress.XtraEditors.Controls.ClosedEventArgs());
+        }
+
         /// <summary>The drop-down offers the entries of Properties.Items.</summary>
         protected override void OnDropDown(System.EventArgs e)
         {

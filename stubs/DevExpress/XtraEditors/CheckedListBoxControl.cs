@@ -3,5 +3,7 @@ namespace DevExpress.XtraEditors
 {
     public class CheckedListBoxControl : System.Windows.Forms.CheckedListBox
     {
+        /// <summary>How the hot item is painted (kept).</summary>
+        public HighlightStyle HighlightedItemStyle { get; set; }
     }
 }

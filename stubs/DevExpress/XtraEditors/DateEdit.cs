@@ -40,7 +40,11 @@ namespace DevExpress.XtraEditors
         {
             ShowEmpty(false);
             base.OnValueChanged(eventargs);
+            if (EditValueChanged != null) EditValueChanged(this, eventargs);
         }
+
+        /// <summary>Raised when the shown date changes.</summary>
+        public event System.EventHandler EditValueChanged;
 
         private void ShowEmpty(bool value)
         {

@@ -12,6 +12,12 @@ namespace DevExpress.XtraEditors
         /// <summary>The images the items' ImageIndex points into.</summary>
         public System.Windows.Forms.ImageList ImageList { get; set; }
 
+        /// <summary>How a hot-tracked item is selected, as set.</summary>
+        public HotTrackSelectMode HotTrackSelectMode { get; set; }
+
+        /// <summary>Whether typing selects the first item starting with the typed text, as set.</summary>
+        public bool IncrementalSearch { get; set; }
+
         private System.Windows.Forms.SortOrder sortOrder = System.Windows.Forms.SortOrder.None;
 
         /// <summary>Ascending keeps the items sorted by their text; DevExpress' Descending is kept as set.</summary>

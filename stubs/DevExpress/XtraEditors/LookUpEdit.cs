@@ -35,6 +35,15 @@ namespace DevExpress.XtraEditors
             }
         }
 
+        /// <summary>Raised when another entry is picked.</summary>
+        public event System.EventHandler EditValueChanged;
+
+        protected override void OnSelectedIndexChanged(System.EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            if (EditValueChanged != null) EditValueChanged(this, e);
+        }
+
         /// <summary>The data source row of the picked entry (a DataRowView for a DataTable), null when none.</summary>
         public object GetSelectedDataRow()
         {

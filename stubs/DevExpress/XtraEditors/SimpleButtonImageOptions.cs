@@ -19,6 +19,9 @@ namespace DevExpress.XtraEditors
 
         public int ImageIndex { get { return owner.ImageIndex; } set { owner.ImageIndex = value; } }
 
+        /// <summary>Where the image sits beside the text, as set.</summary>
+        public ImageAlignToText ImageToTextAlignment { get; set; }
+
         public ImageLocation Location
         {
             get { return location; }

@@ -7,6 +7,22 @@ namespace DevExpress.XtraPivotGrid
 
         /// <summary>The data the pivot summarises (a DataSet, DataTable or list); kept as set.</summary>
         public object DataSource { get; set; }
+
+        /// <summary>Raised to let the code draw a row or column header cell itself.</summary>
+        public event System.EventHandler<PivotCustomDrawFieldValueEventArgs> CustomDrawFieldValue;
+
+        /// <summary>Raised when a field is moved to another area.</summary>
+        public event System.EventHandler<PivotFieldEventArgs> FieldAreaChanged;
+
+        /// <summary>Moves a field to an area, raising FieldAreaChanged when the area changes.</summary>
+        public void SetFieldArea(PivotGridField field, PivotArea area)
+        {
+            if (field == null || field.Area == area) return;
+            field.Area = area;
+            FieldAreaChanged?.Invoke(this, new PivotFieldEventArgs(field));
+        }
+
+        protected virtual void OnCustomDrawFieldValue(PivotCustomDrawFieldValueEventArgs e) { CustomDrawFieldValue?.Invoke(this, e); }
         /// <summary>The fields, each in its area (row, column, data, filter).</summary>
         public PivotGridFieldCollection Fields { get; private set; }
         public PivotGridAppearances Appearance { get; } = new PivotGridAppearances();

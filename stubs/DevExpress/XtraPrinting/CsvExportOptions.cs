@@ -3,5 +3,9 @@ namespace DevExpress.XtraPrinting
 {
     public class CsvExportOptions : ExportOptionsBase
     {
+        public System.Text.Encoding Encoding { get; set; } = System.Text.Encoding.UTF8;
+        public bool QuoteStringsWithSeparators { get; set; } = true;
+        public string Separator { get; set; } = ",";
+        public TextExportMode TextExportMode { get; set; }
     }
 }

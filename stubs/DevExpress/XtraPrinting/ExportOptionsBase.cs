@@ -3,5 +3,7 @@ namespace DevExpress.XtraPrinting
 {
     public class ExportOptionsBase
     {
+        /// <summary>The pages exported ("1-3,5"; empty: all), as set.</summary>
+        public string PageRange { get; set; } = "";
     }
 }

@@ -3,5 +3,12 @@ namespace DevExpress.XtraPrinting
 {
     public class HtmlExportOptions : ExportOptionsBase
     {
+        public string CharacterSet { get; set; } = "utf-8";
+        public bool EmbedImagesInHTML { get; set; }
+        public HtmlExportMode ExportMode { get; set; }
+        public bool RemoveSecondarySymbols { get; set; }
+        public string Title { get; set; } = "";
+        public System.Drawing.Color PageBorderColor { get; set; } = System.Drawing.Color.Black;
+        public int PageBorderWidth { get; set; } = 1;
     }
 }

@@ -3,5 +3,8 @@ namespace DevExpress.XtraPrinting
 {
     public class PdfPermissionsOptions
     {
+        public ChangingPermissions ChangingPermissions { get; set; }
+        public bool EnableCoping { get; set; } = true;
+        public PrintingPermissions PrintingPermissions { get; set; }
     }
 }

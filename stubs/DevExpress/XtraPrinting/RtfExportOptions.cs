@@ -3,5 +3,7 @@ namespace DevExpress.XtraPrinting
 {
     public class RtfExportOptions : ExportOptionsBase
     {
+        public RtfExportMode ExportMode { get; set; }
+        public bool ExportWatermarks { get; set; } = true;
     }
 }

@@ -3,5 +3,10 @@ namespace DevExpress.XtraPrinting
 {
     public class XlsxExportOptions : ExportOptionsBase
     {
+        public XlsxExportMode ExportMode { get; set; }
+        public bool ExportHyperlinks { get; set; } = true;
+        public string SheetName { get; set; } = "Sheet";
+        public bool ShowGridLines { get; set; }
+        public TextExportMode TextExportMode { get; set; }
     }
 }

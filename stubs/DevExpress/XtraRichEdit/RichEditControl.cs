@@ -6,6 +6,92 @@ namespace DevExpress.XtraRichEdit
     {
         public event System.EventHandler InitializeDocument;
 
+        private API.Native.Document document;
+        private readonly System.Collections.Generic.Dictionary<System.Type, object> services = new System.Collections.Generic.Dictionary<System.Type, object>();
+
+        public RichEditControlOptions Options { get; } = new RichEditControlOptions();
+        public RichEditViewRepository Views { get; } = new RichEditViewRepository();
+        public RichEditAppearance Appearance { get; } = new RichEditAppearance();
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
+
+        /// <summary>The bar or ribbon that gives the control its menus, as set.</summary>
+        public object MenuManager { get; set; }
+        public DocumentLayoutUnit LayoutUnit { get; set; }
+        public RichEditViewType ActiveViewType { get; set; }
+
+        /// <summary>The view the control shows (by ActiveViewType).</summary>
+        public RichEditView ActiveView
+        {
+            get
+            {
+                RichEditView v = ActiveViewType == RichEditViewType.Draft ? Views.DraftView : ActiveViewType == RichEditViewType.Simple ? Views.SimpleView : Views.PrintLayoutView;
+                v.Owner = this;
+                return v;
+            }
+        }
+
+        /// <summary>The document as RTF (the rich text box's Rtf).</summary>
+        public string RtfText { get { return Rtf; } set { Rtf = value; } }
+
+        /// <summary>The document: sections, paragraphs, styles and caret over the control's text.</summary>
+        public API.Native.Document Document { get { return document ?? (document = new API.Native.Document(this)); } }
+
+        /// <summary>Adds a service; a syntax-highlight service colours the text when it changes.</summary>
+        public void AddService(System.Type serviceType, object serviceInstance)
+        {
+            services[serviceType] = serviceInstance;
+        }
+
+        public void RemoveService(System.Type serviceType)
+        {
+            services.Remove(serviceType);
+        }
+
+        public new object GetService(System.Type serviceType)
+        {
+            object service;
+            return services.TryGetValue(serviceType, out service) ? service : base.GetService(serviceType);
+        }
+
+        protected override void OnTextChanged(System.EventArgs e)
+        {
+            base.OnTextChanged(e);
+            object service;
+            if (services.TryGetValue(typeof(Services.ISyntaxHighlightService), out service))
+                ((Services.ISyntaxHighlightService)service).Execute();
+        }
+
+        /// <summary>The size of a line of text in the given font (the control's font where none is set).</summary>
+        public System.Drawing.SizeF MeasureSingleLineString(string text, API.Native.CharacterProperties properties)
+        {
+            System.Drawing.Font font = Font;
+            if (properties != null && (properties.FontName != null || properties.FontSize.HasValue))
+                font = new System.Drawing.Font(properties.FontName ?? Font.Name, properties.FontSize ?? Font.Size);
+            return System.Windows.Forms.TextRenderer.MeasureText(text ?? string.Empty, font, new System.Drawing.Size(int.MaxValue, int.MaxValue), System.Windows.Forms.TextFormatFlags.NoPadding);
+        }
+
+        /// <summary>Loads a stream: RTF as rich text, any other format as its text (in the plain-text export encoding).</summary>
+        public void LoadDocument(System.IO.Stream stream, DocumentFormat documentFormat)
+        {
+            if (documentFormat == DocumentFormat.Rtf)
+                LoadFile(stream, System.Windows.Forms.RichTextBoxStreamType.RichText);
+            else
+                using (var reader = new System.IO.StreamReader(stream, Options.Export.PlainText.Encoding, true, 1024, true))
+                    Text = reader.ReadToEnd();
+        }
+
+        /// <summary>Saves to a stream: RTF as rich text, any other format as the plain text (in the plain-text export encoding).</summary>
+        public void SaveDocument(System.IO.Stream stream, DocumentFormat documentFormat)
+        {
+            if (documentFormat == DocumentFormat.Rtf)
+                SaveFile(stream, System.Windows.Forms.RichTextBoxStreamType.RichText);
+            else
+            {
+                byte[] bytes = Options.Export.PlainText.Encoding.GetBytes(Text);
+                stream.Write(bytes, 0, bytes.Length);
+            }
+        }
+
         /// <summary>Loads a file: RTF as rich text, any other format as its text.</summary>
         public void LoadDocument(string fileName, DocumentFormat documentFormat)
         {

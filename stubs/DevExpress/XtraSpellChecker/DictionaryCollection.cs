@@ -1,7 +1,7 @@
-// Stands in for DevExpress.XtraSpellChecker.DictionaryCollection (outside code that can't be had): the type that the project's declarations name.
+// Stands in for DevExpress.XtraSpellChecker.DictionaryCollection: the dictionaries a spell checker uses.
 namespace DevExpress.XtraSpellChecker
 {
-    public class DictionaryCollection
+    public class DictionaryCollection : System.Collections.ObjectModel.Collection<ISpellCheckerDictionary>
     {
     }
 }

@@ -5,6 +5,97 @@ namespace DevExpress.XtraTab
     {
         public event System.EventHandler<DevExpress.XtraTab.TabPageChangingEventArgs> SelectedPageChanging;
 
+        private XtraTabPageCollection pages;
+        private readonly DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel = new DevExpress.LookAndFeel.UserLookAndFeel();
+        private TabHeaderLocation headerLocation = TabHeaderLocation.Top;
+        private DevExpress.Utils.DefaultBoolean showTabHeader = DevExpress.Utils.DefaultBoolean.Default;
+        private System.Drawing.Size shownItemSize;
+        private System.Windows.Forms.TabSizeMode shownSizeMode;
+
+        /// <summary>Raised after another page is shown.</summary>
+        public event TabPageChangedEventHandler SelectedPageChanged;
+
+        protected override void OnSelectedIndexChanged(System.EventArgs e)
+        {
+            base.OnSelectedIndexChanged(e);
+            if (SelectedPageChanged != null) SelectedPageChanged(this, new TabPageChangedEventArgs(null, SelectedTab as XtraTabPage));
+        }
+
+        /// <summary>The index of the page shown.</summary>
+        public int SelectedTabPageIndex { get { return SelectedIndex; } set { SelectedIndex = value; } }
+
+        /// <summary>The painter's name (kept).</summary>
+        public string PaintStyleName { get; set; }
+
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get { return lookAndFeel; } }
+
+        private readonly DevExpress.Utils.AppearanceObject appearance = new DevExpress.Utils.AppearanceObject();
+
+        /// <summary>The control's appearance (DevExpress'; the tab control's own Appearance is its header style).</summary>
+        public new DevExpress.Utils.AppearanceObject Appearance { get { return appearance; } }
+
+        /// <summary>The images the page headers show (an ImageList; the tab control's ImageList).</summary>
+        public object Images
+        {
+            get { return ImageList; }
+            set { ImageList = value as System.Windows.Forms.ImageList; }
+        }
+
+        public DevExpress.Utils.DefaultBoolean HeaderAutoFill { get; set; }
+
+        public TabOrientation HeaderOrientation { get; set; }
+
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStylePage { get; set; }
+
+        /// <summary>The side the headers are on (the tab control's Alignment).</summary>
+        public TabHeaderLocation HeaderLocation
+        {
+            get { return headerLocation; }
+            set
+            {
+                headerLocation = value;
+                switch (value)
+                {
+                    case TabHeaderLocation.Bottom: Alignment = System.Windows.Forms.TabAlignment.Bottom; break;
+                    case TabHeaderLocation.Left: Alignment = System.Windows.Forms.TabAlignment.Left; break;
+                    case TabHeaderLocation.Right: Alignment = System.Windows.Forms.TabAlignment.Right; break;
+                    default: Alignment = System.Windows.Forms.TabAlignment.Top; break;
+                }
+            }
+        }
+
+        /// <summary>False hides the page headers (they shrink to nothing); True or Default shows them.</summary>
+        public DevExpress.Utils.DefaultBoolean ShowTabHeader
+        {
+            get { return showTabHeader; }
+            set
+            {
+                bool hide = value == DevExpress.Utils.DefaultBoolean.False;
+                bool hidden = showTabHeader == DevExpress.Utils.DefaultBoolean.False;
+                showTabHeader = value;
+                if (hide && !hidden)
+                {
+                    shownItemSize = ItemSize;
+                    shownSizeMode = SizeMode;
+                    SizeMode = System.Windows.Forms.TabSizeMode.Fixed;
+                    ItemSize = new System.Drawing.Size(0, 1);
+                }
+                else if (!hide && hidden)
+                {
+                    SizeMode = shownSizeMode;
+                    ItemSize = shownItemSize;
+                }
+            }
+        }
+
+        /// <summary>The control's pages (made by CreateTabCollection on first use).</summary>
+        public new XtraTabPageCollection TabPages { get { return pages ?? (pages = CreateTabCollection()); } }
+
+        /// <summary>The collection TabPages is; a derived control may return its own kind.</summary>
+        protected virtual XtraTabPageCollection CreateTabCollection() { return new XtraTabPageCollection(this); }
+
 
         /// <summary>The page shown.</summary>
         public XtraTabPage SelectedTabPage

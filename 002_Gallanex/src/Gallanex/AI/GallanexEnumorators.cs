@@ -49,7 +49,10 @@ namespace Gallanex.AI {
             Unknown = -1,
             PC = 0,
             TerminalServer = 1,
-            Citrix = 2
+            Citrix = 2,
+            // The members HelpersSessionEnvironment returns that no folder declared; new values.
+            Local = 3,
+            RemoteServer = 4
         }
 
     }

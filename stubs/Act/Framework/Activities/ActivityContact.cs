@@ -14,6 +14,9 @@ namespace Act.Framework.Activities
 
         public string DisplayName { get { return contact == null ? "" : contact.FullName; } }
 
+        /// <summary>The contact's e-mail address (its Email column).</summary>
+        public string EmailAddress { get { return contact == null ? "" : contact.Record.Get<string>("Email", ""); } }
+
         public string CompanyName { get { return contact == null ? "" : contact.Company; } }
 
         public Act.Framework.Contacts.ContactType ContactType { get { return contact == null ? default(Act.Framework.Contacts.ContactType) : contact.ContactType; } }

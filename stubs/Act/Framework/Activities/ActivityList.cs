@@ -12,6 +12,9 @@ namespace Act.Framework.Activities
 
         public int Count { get { return items.Count; } }
 
+        /// <summary>The activity at this position.</summary>
+        public Activity this[int index] { get { return items[index]; } }
+
         public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
     }
 }

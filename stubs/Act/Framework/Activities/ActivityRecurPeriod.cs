@@ -1,5 +1,5 @@
-// Stand-in for Act.Framework.Activities.ActivityRecurPeriod: a setting of how an activity recurs.
+// Stand-in for Act.Framework.Activities.ActivityRecurPeriod: how often an activity recurs.
 namespace Act.Framework.Activities
 {
-    public enum ActivityRecurPeriod { None }
+    public enum ActivityRecurPeriod { None, Daily, Weekly, Monthly, Yearly, NoRecurrence = None }
 }

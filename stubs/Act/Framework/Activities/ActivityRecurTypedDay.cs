@@ -1,5 +1,5 @@
-// Stand-in for Act.Framework.Activities.ActivityRecurTypedDay: a setting of how an activity recurs.
+// Stand-in for Act.Framework.Activities.ActivityRecurTypedDay: a kind of day a recurring activity falls on.
 namespace Act.Framework.Activities
 {
-    public enum ActivityRecurTypedDay { Default }
+    public enum ActivityRecurTypedDay { Default, None, Day, WeekDay, WeekendDay }
 }

@@ -7,5 +7,11 @@ namespace Act.Framework.Activities
         Act.Framework.Companies.CompanyList GetCompanies();
         Act.Framework.Groups.GroupList GetGroups();
         Act.Framework.Opportunities.OpportunityList GetOpportunities();
+
+        /// <summary>The activity's ID.</summary>
+        System.Guid ActivityId { get; }
+
+        /// <summary>The activity's type.</summary>
+        ActivityType Type { get; }
     }
 }

@@ -2,5 +2,5 @@
 // occurrence or the whole series.
 namespace Act.Framework.Activities
 {
-    public enum RecurringChangeOption { ChangeSingleInstance, ChangeEntireRecurrence }
+    public enum RecurringChangeOption { ChangeSingleInstance, ChangeEntireRecurrence, NotSet, OnlyThisOne }
 }

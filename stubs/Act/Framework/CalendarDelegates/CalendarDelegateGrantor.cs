@@ -9,6 +9,11 @@ namespace Act.Framework.CalendarDelegates
         public Guid AccessorId { get; private set; }
         public string Name { get; private set; }
 
+        /// <summary>The ID of the user's own contact record.</summary>
+        public Guid ContactId { get; private set; }
+
         internal CalendarDelegateGrantor(Guid accessorId, string name) { AccessorId = accessorId; Name = name; }
+
+        internal CalendarDelegateGrantor(Guid accessorId, string name, Guid contactId) : this(accessorId, name) { ContactId = contactId; }
     }
 }

@@ -13,7 +13,7 @@ namespace Act.Framework.CalendarDelegates
         public CalendarDelegateGrantor GetCalendarDelegateGrantorByAccessorId(Guid accessorId)
         {
             foreach (Act.Framework.Users.User u in framework.Users.Users)
-                if (u.ID == accessorId) return new CalendarDelegateGrantor(u.ID, u.Name);
+                if (u.ID == accessorId) return new CalendarDelegateGrantor(u.ID, u.Name, u.ContactID);
             return null;
         }
     }

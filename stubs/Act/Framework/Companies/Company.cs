@@ -7,8 +7,10 @@ namespace Act.Framework.Companies
 
         public override string ToString() { return Record.Get<string>("Name", ""); }
 
+        public string Name { get { return Record.Get<string>("Name", ""); } set { Record.Set("Name", value); } }
+
         /// <summary>The contacts whose Company field holds this company's name; no sorting.</summary>
-        public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria = null)
         {
             System.Collections.Generic.List<Act.Framework.Contacts.Contact> found = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
             string name = Record.Get<string>("Name", "");
@@ -19,6 +21,32 @@ namespace Act.Framework.Companies
         }
 
         /// <summary>The opportunities of the company's contacts; no sorting or filtering.</summary>
+        /// <summary>The opportunities of the company's contacts (no sort criteria or filters).</summary>
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return GetOpportunities(null, null); }
+
+        /// <summary>The contacts linked to the company, as GetContacts.</summary>
+        public Act.Framework.Contacts.ContactList GetLinkedContacts(Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetContacts(sortCriteria); }
+
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetOpportunities(sortCriteria, null); }
+
+        /// <summary>The contacts linked to the company by hand (their IDs in its ContactIDs).</summary>
+        public Act.Framework.Contacts.ContactList GetStaticContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> found = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            foreach (Record c in Record.Store.Records("Contact"))
+                if (Record.LinksTo("ContactIDs", (System.Guid)c.Row["ID"])) found.Add(new Act.Framework.Contacts.Contact(c));
+            return new Act.Framework.Contacts.ContactList(found);
+        }
+
+        /// <summary>The opportunities of the contacts linked to the company by hand.</summary>
+        public Act.Framework.Opportunities.OpportunityList GetStaticOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity> found = new System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity>();
+            foreach (Act.Framework.Contacts.Contact c in GetStaticContacts(sortCriteria))
+                foreach (Act.Framework.Opportunities.Opportunity o in c.GetOpportunities(sortCriteria, null)) found.Add(o);
+            return new Act.Framework.Opportunities.OpportunityList(found);
+        }
+
         public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.IFilterCriteria[] filterCriteria)
         {
             System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity> found = new System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity>();

@@ -4,9 +4,10 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Companies
 {
-    public class CompanyList : IEnumerable
+    public class CompanyList : Act.Shared.Collections.DataList<Act.Shared.Collections.IData>
     {
         internal readonly List<Company> Items;
+        internal override IList InnerList { get { return Items; } }
 
         public CompanyList() { Items = new List<Company>(); }
 

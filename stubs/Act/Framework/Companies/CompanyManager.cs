@@ -9,6 +9,25 @@ namespace Act.Framework.Companies
 
         internal CompanyManager(ActFramework framework) { this.framework = framework; }
 
+        /// <summary>The company field of the real name (TBL_COMPANY.COLUMN or the column); an error when there is none and throwIfNotFound.</summary>
+        public CompanyFieldDescriptor GetCompanyFieldDescriptor(string realName, bool throwIfNotFound) { return (CompanyFieldDescriptor)GetMutableEntityFieldDescriptor(realName, throwIfNotFound); }
+
+        /// <summary>The company field of the name, read as the name type says.</summary>
+        public CompanyFieldDescriptor GetCompanyFieldDescriptor(string name, Act.Framework.MutableEntities.FieldNameType nameType) { return (CompanyFieldDescriptor)GetMutableEntityFieldDescriptor(name, nameType); }
+
+        /// <summary>The companies the contact belongs to through its fields: the one its Company field names.</summary>
+        public CompanyList GetContactDynamicCompanyMembership(Act.Framework.Contacts.Contact contact, Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            List<Company> found = new List<Company>();
+            if (contact != null && contact.Company.Length > 0)
+                foreach (Company c in GetAll())
+                    if (string.Equals(c.Name, contact.Company, System.StringComparison.OrdinalIgnoreCase)) found.Add(c);
+            return new CompanyList(found);
+        }
+
+        /// <summary>All companies, in the order of the database.</summary>
+        public CompanyList GetCompanies(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new CompanyList(GetAll()); }
+
         internal List<Company> GetAll()
         {
             List<Company> all = new List<Company>();
@@ -44,6 +63,16 @@ namespace Act.Framework.Companies
         }
 
         /// <summary>A new company; Update() writes it to the database.</summary>
+        /// <summary>The companies the contact is linked to (their ContactIDs hold it).</summary>
+        public CompanyList GetCompaniesByStaticContact(Act.Framework.Contacts.Contact contact) { return GetCompaniesByStaticContact(contact, null); }
+        public CompanyList GetCompaniesByStaticContact(Act.Framework.Contacts.Contact contact, Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            List<Company> found = new List<Company>();
+            if (contact != null)
+                foreach (Company c in GetAll()) if (c.Record.LinksTo("ContactIDs", contact.ID)) found.Add(c);
+            return new CompanyList(found);
+        }
+
         public Company CreateCompany() { return new Company(new Record(framework.Store, "Company", null)); }
         public CompanyList GetCompanyAsCompanyList(Company company) { return new CompanyList(new[] { company }); }
     }

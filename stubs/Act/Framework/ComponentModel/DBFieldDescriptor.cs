@@ -6,15 +6,15 @@ using System.Data;
 
 namespace Act.Framework.ComponentModel
 {
-    public class DBFieldDescriptor
+    public class DBFieldDescriptor : Act.Framework.Database.DescriptorBase
     {
         internal DataStore Store;
         internal string StoreTable;
         internal string StoreColumn;
 
-        public DBFieldDescriptor() { }
+        public DBFieldDescriptor() : base("DBField", new Attribute[0]) { }
 
-        internal DBFieldDescriptor(DataStore store, string table, string column)
+        internal DBFieldDescriptor(DataStore store, string table, string column) : this()
         {
             Store = store; StoreTable = table; StoreColumn = column;
         }
@@ -36,10 +36,10 @@ namespace Act.Framework.ComponentModel
         }
 
         /// <summary>The real name: TABLE.COLUMN.</summary>
-        public string Name { get { return StoreColumn == null ? null : TableName + "." + ColumnName.ToUpperInvariant(); } }
+        public override string Name { get { return StoreColumn == null ? null : TableName + "." + ColumnName.ToUpperInvariant(); } }
 
         /// <summary>The name users see: the Field table's display name, else the column.</summary>
-        public string DisplayName
+        public override string DisplayName
         {
             get
             {
@@ -66,9 +66,9 @@ namespace Act.Framework.ComponentModel
         }
 
         /// <summary>The .NET type of the field's values.</summary>
-        public Type PropertyType { get { return FieldSchema.ValueType(ACTFieldType); } }
+        public override Type PropertyType { get { return FieldSchema.ValueType(ACTFieldType); } }
 
-        public bool IsReadOnly
+        public override bool IsReadOnly
         {
             get
             {
@@ -78,13 +78,13 @@ namespace Act.Framework.ComponentModel
         }
 
         /// <summary>The field's value on a record (a contact, company, group, opportunity or custom record).</summary>
-        public object GetValue(object entity)
+        public override object GetValue(object entity)
         {
             return RecordOf(entity).Get(StoreColumn);
         }
 
         /// <summary>Sets the field on a record; the record's Update() writes it.</summary>
-        public void SetValue(object entity, object value)
+        public override void SetValue(object entity, object value)
         {
             if (IsReadOnly) throw new InvalidOperationException("The field " + Name + " is read-only.");
             RecordOf(entity).Set(StoreColumn, value == DBNull.Value ? null : value);
@@ -98,6 +98,12 @@ namespace Act.Framework.ComponentModel
                 throw new ArgumentException("The field " + Name + " is not a field of a " + e.Record.Table + " record.", "entity");
             return e.Record;
         }
+
+        /// <summary>The records a field belongs to are the entities of the data file.</summary>
+        public override Type ComponentType { get { return typeof(Act.Framework.MutableEntities.MutableEntity); } }
+        public override bool CanResetValue(object component) { return false; }
+        public override void ResetValue(object component) { }
+        public override bool ShouldSerializeValue(object component) { return false; }
 
         public override string ToString() { return DisplayName; }
     }

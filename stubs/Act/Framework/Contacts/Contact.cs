@@ -56,6 +56,12 @@ namespace Act.Framework.Contacts
 
         public override string ToString() { return FullName; }
 
+        /// <summary>The contact's name fields, set as a whole.</summary>
+        public ContactFields ContactFields { get { return new ContactFields(Record); } }
+
+        /// <summary>Links the contact to the company (its Company field takes the company's name).</summary>
+        public void SetCompanyLink(Act.Framework.Companies.Company company) { Company = company == null ? "" : company.Name; }
+
         /// <summary>The ID of the company whose name the contact's Company field holds (Guid.Empty when none has it).</summary>
         public System.Guid CompanyID
         {

@@ -26,6 +26,16 @@ namespace Act.Framework.Contacts
         }
 
         /// <summary>The contact record of the user logged on.</summary>
+        /// <summary>The secondary contacts of a contact: the contacts whose PrimaryContactID is it.</summary>
+        public ContactList GetSecondaryContacts(Act.Shared.Collections.SortCriteria[] sortCriteria, Contact contact)
+        {
+            List<Contact> found = new List<Contact>();
+            if (contact != null)
+                foreach (Record r in framework.Store.Records("Contact"))
+                    if (r.LinksTo("PrimaryContactID", contact.ID)) found.Add(new Contact(r));
+            return new ContactList(found);
+        }
+
         public Contact GetMyRecord() { return Get(framework.CurrentUser.ContactID); }
 
         /// <summary>
@@ -44,6 +54,9 @@ namespace Act.Framework.Contacts
 
         public ContactList GetContactAsContactList(Contact contact) { return new ContactList(new[] { contact }); }
 
+        /// <summary>The contact field of the real name, as GetContactFieldDescriptor.</summary>
+        public ContactFieldDescriptor GetFieldDescriptor(string realName, bool throwIfNotFound) { return GetContactFieldDescriptor(realName, throwIfNotFound); }
+
         /// <summary>A new contact; Update() writes it to the database.</summary>
         public Contact CreateContact() { return new Contact(new Record(framework.Store, "Contact", null)); }
 
@@ -61,6 +74,8 @@ namespace Act.Framework.Contacts
         }
 
         /// <summary>The field of the given name, read as the name type says (a real name, TBL_CONTACT.COLUMN or the column, or a display name); Nothing when no field has it.</summary>
+        public ContactFieldDescriptor GetContactFieldDescriptor(string name) { return GetContactFieldDescriptor(name, Act.Framework.MutableEntities.FieldNameType.RealName); }
+
         public ContactFieldDescriptor GetContactFieldDescriptor(string name, Act.Framework.MutableEntities.FieldNameType nameType)
         {
             foreach (ContactFieldDescriptor f in GetContactFieldDescriptors())
@@ -86,7 +101,7 @@ namespace Act.Framework.Contacts
         }
 
         /// <summary>All contacts, ordered by the sort criteria.</summary>
-        public ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        public ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria = null)
         {
             List<Contact> all = new List<Contact>(GetAll().Items);
             // A stable sort: contacts the criteria don't tell apart keep the database's order.
@@ -94,13 +109,23 @@ namespace Act.Framework.Contacts
             return new ContactList(all);
         }
 
+        /// <summary>Deletes the contact's record from the database.</summary>
+        public void DeleteContact(Contact contact)
+        {
+            if (contact == null) throw new System.ArgumentNullException("contact");
+            contact.Record.Delete();
+        }
+
         /// <summary>The contacts of the given IDs that exist, in the order of the IDs.</summary>
         public ContactList GetContactsByID(Act.Shared.Collections.SortCriteria[] sortCriteria, System.Guid[] ids)
         {
+            // A lookup by IDs: each contact once, whatever number of times its ID is given.
             List<Contact> found = new List<Contact>();
+            HashSet<System.Guid> seen = new HashSet<System.Guid>();
             if (ids != null)
                 foreach (System.Guid id in ids)
                 {
+                    if (!seen.Add(id)) continue;
                     Contact c = Get(id);
                     if (c != null) found.Add(c);
                 }

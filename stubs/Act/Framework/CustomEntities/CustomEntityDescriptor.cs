@@ -20,5 +20,16 @@ namespace Act.Framework.CustomEntities
         public CustomEntityType EntityType { get { return CustomEntityType.CustomSubEntity; } }
 
         public override string ToString() { return DisplayName; }
+
+        /// <summary>The ParentEntity flags by name (the values of ParentEntity).</summary>
+        [System.Flags]
+        public enum ParentEntityEnum
+        {
+            None = 0,
+            Contact = 1,
+            Group = 2,
+            Company = 4,
+            Opportunity = 8
+        }
     }
 }

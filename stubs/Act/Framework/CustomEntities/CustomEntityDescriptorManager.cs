@@ -67,6 +67,9 @@ namespace Act.Framework.CustomEntities
             return null;
         }
 
+        /// <summary>The custom table of that name, as GetCustomEntityDescriptor.</summary>
+        public CustomEntityDescriptor GetEntityDescriptor(string name) { return GetCustomEntityDescriptor(name); }
+
         /// <summary>Defines a custom sub-table attached to the parents given (flags: contact 1, group 2, company 4, opportunity 8).</summary>
         public CustomEntityDescriptor CreateCustomSubEntity(string name, string displayName, object parentEntities, bool defineFields, string description)
         {
@@ -79,6 +82,37 @@ namespace Act.Framework.CustomEntities
             AddRecordTable(name);
             r.Update();
             return new CustomEntityDescriptor(r);
+        }
+
+        /// <summary>Changes the description of a custom table.</summary>
+        public void UpdateCustomEntityDescription(CustomEntityDescriptor descriptor, string description)
+        {
+            if (descriptor == null) throw new ArgumentNullException("descriptor");
+            descriptor.Definition.Set("Description", description);
+            descriptor.Definition.Update();
+        }
+
+        /// <summary>Changes the display name of a custom table.</summary>
+        public void UpdateCustomEntityDisplayName(CustomEntityDescriptor descriptor, string displayName)
+        {
+            if (descriptor == null) throw new ArgumentNullException("descriptor");
+            descriptor.Definition.Set("DisplayName", displayName);
+            descriptor.Definition.Update();
+        }
+
+        /// <summary>Deletes a custom table: its definition, its fields and its records.</summary>
+        public void DeleteCustomEntity(CustomEntityDescriptor descriptor)
+        {
+            if (descriptor == null) throw new ArgumentNullException("descriptor");
+            DataStore store = framework.Store;
+            string name = descriptor.Name;
+            DataTable fields = store.Table("Field");
+            if (fields != null)
+                foreach (DataRow f in fields.Select())
+                    if (f.RowState != DataRowState.Deleted && string.Equals(f["Table"] as string, name, StringComparison.OrdinalIgnoreCase)) f.Delete();
+            DataTable records = store.Table(name);
+            if (records != null) store.Data.Tables.Remove(records);
+            descriptor.Definition.Delete();
         }
 
         /// <summary>The manager of a custom sub-table's records, which it makes as instances of T.</summary>

@@ -5,9 +5,10 @@ using System.Collections.Generic;
 
 namespace Act.Framework.CustomEntities
 {
-    public class CustomEntityList<T> : IEnumerable, System.ComponentModel.IBindingList
+    public class CustomEntityList<T> : Act.Shared.Collections.DataList<T>, System.ComponentModel.IBindingList
     {
         internal readonly List<T> Items;
+        internal override IList InnerList { get { return Items; } }
         public CustomEntityList() { Items = new List<T>(); FieldDescriptors = new List<CustomEntityFieldDescriptor>(); }
         internal CustomEntityList(IEnumerable<T> records) : this() { Items.AddRange(records); }
 

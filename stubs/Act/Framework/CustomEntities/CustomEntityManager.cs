@@ -38,8 +38,42 @@ namespace Act.Framework.CustomEntities
                 null, new object[] { new CustomSubEntityInitializationState(r) }, null);
         }
 
+        /// <summary>The field of that name (column, TABLE.COLUMN or display name, any case); else null, or an error when throwIfNotFound.</summary>
+        public CustomEntityFieldDescriptor GetCustomEntityFieldDescriptor(string name, bool throwIfNotFound)
+        {
+            string column = name == null ? "" : name.Substring(name.LastIndexOf('.') + 1);
+            foreach (CustomEntityFieldDescriptor d in GetCustomEntityFieldDescriptors())
+                if (string.Equals(d.ColumnName, column, System.StringComparison.OrdinalIgnoreCase) || string.Equals(d.DisplayName, name, System.StringComparison.OrdinalIgnoreCase)) return d;
+            if (throwIfNotFound) throw new System.ArgumentException("No field " + name + " in " + ManagedEntity.Name, "name");
+            return null;
+        }
+
+        /// <summary>The records of the given IDs that exist, in the order of the IDs.</summary>
+        public CustomEntityList<T> GetCustomEntitiesByID(Act.Shared.Collections.SortCriteria[] sortCriteria, System.Guid[] ids)
+        {
+            List<T> found = new List<T>();
+            if (ids != null)
+                foreach (System.Guid id in ids)
+                {
+                    System.Data.DataRow row = Framework.Store.Find(ManagedEntity.Name, id);
+                    if (row != null) found.Add(Make(new Record(Framework.Store, ManagedEntity.Name, row)));
+                }
+            return new CustomEntityList<T>(found) { NewEntity = CreateEntity };
+        }
+
+        /// <summary>Deletes a record of the table.</summary>
+        public void DeleteCustomEntity(T entity)
+        {
+            Act.Framework.MutableEntities.MutableEntity e = entity as Act.Framework.MutableEntities.MutableEntity;
+            if (e == null) throw new System.ArgumentNullException("entity");
+            e.Record.Delete();
+        }
+
         /// <summary>A new record of the table; Update() writes it.</summary>
         public T CreateEntity() { return Make(new Record(Framework.Store, ManagedEntity.Name, null)); }
+
+        /// <summary>A new record of the table, as CreateEntity.</summary>
+        public T CreateCustomEntity() { return CreateEntity(); }
 
         /// <summary>The records that pass every filter (filter clauses and field comparisons).</summary>
         public CustomEntityList<T> GetCustomEntities(Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)

@@ -2,7 +2,7 @@
 // project's classes derive from it; Update() writes the record and raises Updated.
 namespace Act.Framework.CustomEntities
 {
-    public class CustomSubEntity : Act.Framework.MutableEntities.MutableEntity
+    public class CustomSubEntity : CustomEntity
     {
         protected CustomSubEntity(CustomSubEntityInitializationState state) : base(state.Record)
         {
@@ -17,6 +17,12 @@ namespace Act.Framework.CustomEntities
         public void SetCompanies(Act.Framework.Companies.CompanyList companies) { SetLinks("CompanyIDs", companies); }
         public void SetGroups(Act.Framework.Groups.GroupList groups) { SetLinks("GroupIDs", groups); }
         public void SetOpportunities(Act.Framework.Opportunities.OpportunityList opportunities) { SetLinks("OpportunityIDs", opportunities); }
+
+        /// <summary>Detach the record from all its contacts, companies, groups or opportunities (Update() writes it).</summary>
+        public void ClearContacts() { SetLinks("ContactIDs", null); }
+        public void ClearCompanies() { SetLinks("CompanyIDs", null); }
+        public void ClearGroups() { SetLinks("GroupIDs", null); }
+        public void ClearOpportunities() { SetLinks("OpportunityIDs", null); }
 
         public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
@@ -43,6 +49,12 @@ namespace Act.Framework.CustomEntities
 
         /// <summary>The user who manages the record.</summary>
         public void SetRecordManager(Act.Framework.Users.User user) { Record.Set("RecordManagerIDs", user == null ? null : user.ID.ToString()); }
+
+        /// <summary>The ID of the user who manages the record (Guid.Empty when none is set).</summary>
+        public System.Guid RecordManagerID
+        {
+            get { string id = Record.Get<string>("RecordManagerIDs", ""); return string.IsNullOrEmpty(id) ? System.Guid.Empty : new System.Guid(id.Split(',')[0].Trim()); }
+        }
 
         private void SetLinks(string column, System.Collections.IEnumerable records)
         {

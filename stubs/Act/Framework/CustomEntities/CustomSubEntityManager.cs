@@ -12,6 +12,11 @@ namespace Act.Framework.CustomEntities
         public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Groups.Group parent, Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria) { return Attached("GroupIDs", parent, filterCriteria); }
         public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Opportunities.Opportunity parent, Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria) { return Attached("OpportunityIDs", parent, filterCriteria); }
 
+        public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Contacts.Contact parent, Act.Shared.Collections.SortCriteria[] sortCriteria) { return Attached("ContactIDs", parent, null); }
+        public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Companies.Company parent, Act.Shared.Collections.SortCriteria[] sortCriteria) { return Attached("CompanyIDs", parent, null); }
+        public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Groups.Group parent, Act.Shared.Collections.SortCriteria[] sortCriteria) { return Attached("GroupIDs", parent, null); }
+        public CustomEntityList<T> GetCustomSubEntities(Act.Framework.Opportunities.Opportunity parent, Act.Shared.Collections.SortCriteria[] sortCriteria) { return Attached("OpportunityIDs", parent, null); }
+
         private CustomEntityList<T> Attached(string links, Act.Framework.MutableEntities.MutableEntity parent, IFilterCriteria[] filterCriteria)
         {
             string id = parent == null ? null : parent.ID.ToString();

@@ -10,6 +10,11 @@ namespace Act.Framework.CustomEntities
         Contact = 1,
         Group = 2,
         Company = 4,
-        Opportunity = 8
+        Opportunity = 8,
+        // The plural names callers also use, for the same flags.
+        Contacts = Contact,
+        Groups = Group,
+        Companies = Company,
+        Opportunities = Opportunity
     }
 }

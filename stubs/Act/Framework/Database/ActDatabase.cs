@@ -16,5 +16,8 @@ namespace Act.Framework.Database
 
         /// <summary>False: the data file is the main database, not a remote copy.</summary>
         public bool IsSubscriber { get { return false; } }
+
+        /// <summary>The version of the database's schema (the stand-in's data file has the layout of ACT! 20).</summary>
+        public string SchemaVersion { get { return "20.0.0.0"; } }
     }
 }

@@ -657,6 +657,8 @@ namespace Act.Framework.Database
         _Integer64,
         DecimalField,
         CharacterCode,
-        Bool
+        Bool,
+        TimeStamp,
+        DateTimeTz
     }
 }

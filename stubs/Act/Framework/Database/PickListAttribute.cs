@@ -1,6 +1,6 @@
 // Stands in for Act.Framework.Database.PickListAttribute (outside code that can't be had): the pick list a field
 // offers and how (limit to the list, several entries, type-ahead, descriptions shown). PickListID names the
-// list (PickListManager.GetPickList(name)); None: the field has no pick list.
+// list (PickListManager.GetPickList(id)); None: the field has no pick list.
 namespace Act.Framework.Database
 {
     public class PickListAttribute : System.Attribute
@@ -9,15 +9,15 @@ namespace Act.Framework.Database
 
         public PickListAttribute(Act.Framework.PickLists.PickList pickList, bool isLimitToList, bool isMultiSelect, bool isTypeAhead, bool showDescription)
         {
-            PickListID = pickList == null ? null : pickList.Name;
+            PickListID = pickList == null ? System.Guid.Empty : pickList.ID;
             IsLimitToList = isLimitToList;
             IsMultiSelect = isMultiSelect;
             IsTypeAhead = isTypeAhead;
             ShowDescription = showDescription;
         }
 
-        /// <summary>The name of the pick list (null for None).</summary>
-        public string PickListID { get; private set; }
+        /// <summary>The ID of the pick list (Guid.Empty for None).</summary>
+        public System.Guid PickListID { get; private set; }
 
         public bool IsLimitToList { get; private set; }
 

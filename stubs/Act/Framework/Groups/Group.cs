@@ -5,6 +5,36 @@ namespace Act.Framework.Groups
     {
         internal Group(Record record) : base(record) { }
 
+        /// <summary>The contacts of the group (its ContactIDs).</summary>
+        public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> found = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            foreach (Record r in Record.Store.Records("Contact"))
+                if (Record.LinksTo("ContactIDs", r.ID)) found.Add(new Act.Framework.Contacts.Contact(r));
+            return new Act.Framework.Contacts.ContactList(found);
+        }
+
         public override string ToString() { return Record.Get<string>("Name", ""); }
+
+        // The linked records (no sort criteria).
+        public Act.Framework.Contacts.ContactList GetContacts() { return GetContacts(null); }
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return GetOpportunities(null, null); }
+
+        /// <summary>The opportunities linked to the group (their GroupIDs hold it).</summary>
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return GetOpportunities(sortCriteria, null);
+        }
+
+        /// <summary>The opportunities linked to the group that pass every filter.</summary>
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.IFilterCriteria[] filterCriteria)
+        {
+            System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity> found = new System.Collections.Generic.List<Act.Framework.Opportunities.Opportunity>();
+            foreach (Record r in Record.Store.Records("Opportunity"))
+                if (r.LinksTo("GroupIDs", ID) && Act.Framework.FilterClause.PassesAll(filterCriteria, r)) found.Add(new Act.Framework.Opportunities.Opportunity(r));
+            return new Act.Framework.Opportunities.OpportunityList(found);
+        }
+
+        public string Name { get { return Record.Get<string>("Name", ""); } set { Record.Set("Name", value); } }
     }
 }

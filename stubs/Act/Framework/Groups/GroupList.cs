@@ -4,9 +4,10 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Groups
 {
-    public class GroupList : IEnumerable
+    public class GroupList : Act.Shared.Collections.DataList<Act.Shared.Collections.IData>
     {
         internal readonly List<Group> Items;
+        internal override IList InnerList { get { return Items; } }
 
         public GroupList() { Items = new List<Group>(); }
 

@@ -9,6 +9,22 @@ namespace Act.Framework.Groups
 
         internal GroupManager(ActFramework framework) { this.framework = framework; }
 
+        /// <summary>The group field of the real name (TBL_GROUP.COLUMN or the column); an error when there is none and throwIfNotFound.</summary>
+        public GroupFieldDescriptor GetGroupFieldDescriptor(string realName, bool throwIfNotFound) { return (GroupFieldDescriptor)GetMutableEntityFieldDescriptor(realName, throwIfNotFound); }
+
+        /// <summary>The group field of the name, read as the name type says.</summary>
+        public GroupFieldDescriptor GetGroupFieldDescriptor(string name, Act.Framework.MutableEntities.FieldNameType nameType) { return (GroupFieldDescriptor)GetMutableEntityFieldDescriptor(name, nameType); }
+
+        /// <summary>The groups the contact belongs to through a membership query: the stand-in's groups have only
+        /// static members (ContactIDs), so none.</summary>
+        public GroupList GetContactDynamicGroupMembership(Act.Framework.Contacts.Contact contact, Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            return new GroupList();
+        }
+
+        /// <summary>All groups, in the order of the database.</summary>
+        public GroupList GetGroups(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new GroupList(GetAll()); }
+
         internal List<Group> GetAll()
         {
             List<Group> all = new List<Group>();
@@ -44,6 +60,16 @@ namespace Act.Framework.Groups
         }
 
         /// <summary>A new group; Update() writes it to the database.</summary>
+        /// <summary>The groups the contact is a member of (their ContactIDs hold it).</summary>
+        public GroupList GetGroupsByStaticContact(Act.Framework.Contacts.Contact contact) { return GetGroupsByStaticContact(contact, null); }
+        public GroupList GetGroupsByStaticContact(Act.Framework.Contacts.Contact contact, Act.Shared.Collections.SortCriteria[] sortCriteria)
+        {
+            List<Group> found = new List<Group>();
+            if (contact != null)
+                foreach (Group g in GetAll()) if (g.Record.LinksTo("ContactIDs", contact.ID)) found.Add(g);
+            return new GroupList(found);
+        }
+
         public Group CreateGroup() { return new Group(new Record(framework.Store, "Group", null)); }
         public GroupList GetGroupAsGroupList(Group group) { return new GroupList(new[] { group }); }
     }

@@ -8,8 +8,34 @@ namespace Act.Framework.Histories
         public History() { }
         internal History(Record record) { Record = record; }
 
+        /// <summary>The history's ID (Guid.Empty until it is first written).</summary>
+        public System.Guid ID { get { return Record == null ? System.Guid.Empty : Record.ID; } }
+
+        /// <summary>The activity whose clearing recorded the history (Guid.Empty for none).</summary>
+        public System.Guid ActivityClearedId { get { return Record.Get("ActivityID", System.Guid.Empty); } set { Record.Set("ActivityID", value); } }
+
+        /// <summary>The user (contact ID) who recorded the history.</summary>
+        public System.Guid CreateUserID { get { return Record.Get("CreateUserID", System.Guid.Empty); } set { Record.Set("CreateUserID", value); } }
+
         /// <summary>Writes the history to the database (a new one is added).</summary>
         public void Update() { Record.Update(); }
+
+        /// <summary>When the history was recorded (its CreateDate; its start time where it has none).</summary>
+        public System.DateTime CreateDate { get { return Record.Get("CreateDate", StartTime); } }
+
+        /// <summary>The name of who recorded it (CreateUserID: a user's contact record, or a user); empty when unknown.</summary>
+        public string CreateUserName
+        {
+            get
+            {
+                System.Guid id = CreateUserID;
+                if (id == System.Guid.Empty) return "";
+                System.Data.DataRow c = Record.Store.Find("Contact", id);
+                if (c != null) return c["FullName"] as string ?? "";
+                System.Data.DataRow u = Record.Store.Find("User", id);
+                return u == null ? "" : u["Name"] as string ?? "";
+            }
+        }
 
         // The fields of the history's row (HistoryManager's History table).
         public string Regarding { get { return Record.Get<string>("Regarding", ""); } set { Record.Set("Regarding", value); } }

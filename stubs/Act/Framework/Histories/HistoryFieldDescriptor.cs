@@ -6,6 +6,9 @@ namespace Act.Framework.Histories
     {
         public HistoryFieldDescriptor() { }
 
+        /// <summary>The descriptor of a history field, read from the History table's column of that name.</summary>
+        public HistoryFieldDescriptor(HistoryField field) { StoreTable = "History"; StoreColumn = field.ToString(); }
+
         internal HistoryFieldDescriptor(DataStore store, string column) : base(store, "History", column) { }
     }
 }

@@ -93,6 +93,15 @@ namespace Act.Framework.Histories
             return Create(contacts, historyType, isPrivate, startTime, endTime, regarding, details, attachment);
         }
 
+        /// <summary>A new, empty history (now, no type, no records); the caller sets it and Update() writes it.</summary>
+        public History CreateHistory()
+        {
+            Record r = new Record(framework.Store, Table, null);
+            r.Set("StartTime", DateTime.Now);
+            r.Set("EndTime", DateTime.Now);
+            return new History(r);
+        }
+
         private History Create(System.Collections.IEnumerable contacts, HistoryType historyType, bool isPrivate, DateTime startTime,
             DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment)
         {
@@ -113,7 +122,70 @@ namespace Act.Framework.Histories
             return new History(r);
         }
 
+        /// <summary>The histories recorded when the activity was cleared (their ActivityID is its ID), newest first.</summary>
+        public HistoryList GetHistories(Act.Framework.Activities.Activity activity)
+        {
+            List<History> found = new List<History>();
+            if (activity != null)
+                foreach (Record r in framework.Store.Records(Table))
+                    if (r.Get("ActivityID", Guid.Empty) == activity.ActivityId) found.Add(new History(r));
+            found.Sort((a, b) => b.StartTime.CompareTo(a.StartTime));
+            return new HistoryList(found);
+        }
+
         /// <summary>The fields of the History table.</summary>
+        /// <summary>The histories attached to a contact, company, group or opportunity (through the history's
+        /// ContactIDs, CompanyIDs, GroupIDs or OpportunityIDs), newest first.</summary>
+        public HistoryList GetHistories(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity)
+        {
+            return GetHistories(sortCriteria, entity, null, true);
+        }
+
+        /// <summary>As above, those passing every filter; without includePrivate, other users' private histories are left out.</summary>
+        public HistoryList GetHistories(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            IFilterCriteria[] filterCriteria, bool includePrivate)
+        {
+            List<History> found = new List<History>();
+            if (entity == null) return new HistoryList(found);
+            Guid me = framework.CurrentUser == null ? Guid.Empty : framework.CurrentUser.ID;
+            foreach (Record r in framework.Store.Records(Table))
+            {
+                if (!r.LinksTo(entity.Record.Table + "IDs", entity.ID) || !FilterClause.PassesAll(filterCriteria, r)) continue;
+                if (!includePrivate && r.Get("IsPrivate", false) && r.Get("CreateUserID", Guid.Empty) != me) continue;
+                found.Add(new History(r));
+            }
+            found.Sort((x, y) => y.Record.Get("StartTime", DateTime.MinValue).CompareTo(x.Record.Get("StartTime", DateTime.MinValue)));
+            return new HistoryList(found);
+        }
+
+        /// <summary>As the generic overload below, for a call that passes Nothing as the aggregation (AggregationType.None).</summary>
+        public HistoryList GetHistories(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            object aggregation, IFilterCriteria[] filterCriteria, bool includePrivate)
+        {
+            return GetHistories(sortCriteria, entity, aggregation == null ? Act.Framework.ComponentModel.AggregationType.None
+                : (Act.Framework.ComponentModel.AggregationType)aggregation, filterCriteria, includePrivate);
+        }
+
+        /// <summary>The histories of a record passing every filter (without includePrivate, other users' private ones
+        /// left out); for a company or group with AggregationType.Union also those of its contacts. (Generic in the
+        /// aggregation, an Act.Framework.ComponentModel.AggregationType, so that a call with Nothing there still
+        /// means the overload with two filter lists.)</summary>
+        public HistoryList GetHistories<TAggregation>(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            TAggregation aggregation, IFilterCriteria[] filterCriteria, bool includePrivate) where TAggregation : struct
+        {
+            if ((Act.Framework.ComponentModel.AggregationType)(object)aggregation == Act.Framework.ComponentModel.AggregationType.None || entity == null)
+                return GetHistories(sortCriteria, entity, filterCriteria, includePrivate);
+            List<History> found = new List<History>(GetHistories(sortCriteria, entity, filterCriteria, includePrivate).Items);
+            foreach (string id in entity.Record.Get("ContactIDs", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries))
+            {
+                DataRow row = framework.Store.Find("Contact", new Guid(id.Trim()));
+                if (row == null) continue;
+                foreach (History h in GetHistories(sortCriteria, new Act.Framework.Contacts.Contact(new Record(framework.Store, "Contact", row)), filterCriteria, includePrivate).Items)
+                    if (!found.Exists(x => x.Record.ID == h.Record.ID)) found.Add(h);
+            }
+            return new HistoryList(found);
+        }
+
         public HistoryFieldDescriptor[] GetFieldDescriptors()
         {
             List<HistoryFieldDescriptor> all = new List<HistoryFieldDescriptor>();
@@ -146,6 +218,23 @@ namespace Act.Framework.Histories
             history.Record.Set("CreateUserID", createUserId);
             history.ManageUserID = manageUserId;
             return history;
+        }
+
+        /// <summary>A new history of the groups, of the activity given, recorded and managed by the user given (the ID of
+        /// their contact record).</summary>
+        public History CreateHistory(Act.Framework.Groups.GroupList groups, Guid activityId, HistoryType historyType, bool isPrivate,
+            DateTime startTime, DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment, Guid userId)
+        {
+            return CreateHistory(null, groups, null, null, activityId, historyType, isPrivate, startTime, endTime, regarding, details, attachment, userId, userId);
+        }
+
+        /// <summary>A new history of the contacts, groups and companies, of the activity given, recorded by the first user and
+        /// managed by the second (the IDs of their contact records).</summary>
+        public History CreateHistory(Act.Framework.Contacts.ContactList contacts, Act.Framework.Groups.GroupList groups,
+            Act.Framework.Companies.CompanyList companies, Guid activityId, HistoryType historyType, bool isPrivate, DateTime startTime,
+            DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment, Guid createUserId, Guid manageUserId)
+        {
+            return CreateHistory(contacts, groups, companies, null, activityId, historyType, isPrivate, startTime, endTime, regarding, details, attachment, createUserId, manageUserId);
         }
     }
 }

@@ -38,6 +38,22 @@ namespace Act.Framework.Histories
 
         public override int GetHashCode() { return ID; }
 
+        /// <summary>How the activity was cleared: the type's name less its activity type ("Completed" of "Call
+        /// Completed"); the whole name for a type of no activity.</summary>
+        public string ClearType
+        {
+            get
+            {
+                string name = Name ?? "";
+                if (!string.IsNullOrEmpty(ActivityTypeName) && name.StartsWith(ActivityTypeName + " ", System.StringComparison.OrdinalIgnoreCase))
+                    return name.Substring(ActivityTypeName.Length + 1);
+                return name;
+            }
+        }
+
+        /// <summary>The type's description: its name.</summary>
+        public string Description { get { return Name; } }
+
         /// <summary>The type's number (ID).</summary>
         public int HistoryTypeId { get { return ID; } }
     }

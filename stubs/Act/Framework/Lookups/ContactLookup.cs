@@ -11,9 +11,19 @@ namespace Act.Framework.Lookups
         private readonly ActFramework framework;
         internal ContactLookup(Criteria[] criteria, ActFramework framework) { this.criteria = criteria; this.framework = framework; }
 
-        /// <summary>The contacts that meet the criteria (joined by their logical operators).</summary>
+        private readonly Act.Framework.Contacts.ContactList contacts;
+        /// <summary>A lookup of the contacts of a list (LookupManager.LookupContacts).</summary>
+        internal ContactLookup(Act.Framework.Contacts.ContactList contacts, ActFramework framework)
+        {
+            this.criteria = new Criteria[0]; this.contacts = contacts; this.framework = framework;
+        }
+
+        public Act.Framework.Contacts.ContactList GetContacts() { return GetContacts(null); }
+
+        /// <summary>The contacts that meet the criteria (joined by their logical operators), or those of the list it was made of.</summary>
         public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
+            if (contacts != null) return new Act.Framework.Contacts.ContactList(contacts.Items);
             List<Act.Framework.Contacts.Contact> found = new List<Act.Framework.Contacts.Contact>();
             foreach (Act.Framework.Contacts.Contact c in framework.Contacts.GetAll())
                 if (Criteria.MatchesAll(criteria, c.Record)) found.Add(c);
@@ -25,6 +35,7 @@ namespace Act.Framework.Lookups
         /// <summary>The contacts that meet every criterion.</summary>
         internal Act.Framework.Contacts.ContactList Run(ActFramework framework)
         {
+            if (contacts != null) return GetContacts(null);
             List<Act.Framework.Contacts.Contact> found = new List<Act.Framework.Contacts.Contact>();
             foreach (Act.Framework.Contacts.Contact c in framework.Contacts.GetAll())
             {

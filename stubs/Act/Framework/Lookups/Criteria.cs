@@ -3,25 +3,48 @@ namespace Act.Framework.Lookups
 {
     public class Criteria
     {
-        internal readonly string FieldName;
-        internal readonly string Value;
+        private readonly string fieldName;
+        // true for a criterion with an operator; one made from a field and a text alone tests "contains"
+        private readonly bool compares;
 
-        internal Criteria(string fieldName, string value) { FieldName = fieldName; Value = value; }
+        /// <summary>The column the criterion tests.</summary>
+        internal string FieldName { get { return Column != null ? Column.Column : fieldName; } }
+
+        /// <summary>The text the value compares as (null for none or a ValueEnum such as "blank").</summary>
+        internal string Text { get { return Value == null || Value is ValueEnum ? null : Value.ToString(); } }
+
+        internal Criteria(string fieldName, string value) { this.fieldName = fieldName; Value = value; }
 
         /// <summary>A criterion as ACT!'s lookups take it: the field (column), how it compares, with what, and how it joins the next criterion.</summary>
         public Criteria(LogicalOperator logicalOperator, int leftParens, int rightParens, CriteriaColumn column, OperatorEnum op, object value)
         {
             LogicalOperator = logicalOperator;
-            FieldName = column == null ? null : column.Column;
+            LeftParentheses = leftParens;
+            RightParentheses = rightParens;
+            Column = column;
             Operator = op;
-            Compared = value;
-            Value = value == null || value is ValueEnum ? null : value.ToString();
+            Value = value;
+            compares = true;
         }
 
         /// <summary>How the criterion joins the next one.</summary>
         public LogicalOperator LogicalOperator { get; set; }
-        internal readonly OperatorEnum? Operator;
-        internal readonly object Compared;
+
+        /// <summary>The field tested.</summary>
+        public CriteriaColumn Column { get; private set; }
+
+        /// <summary>How the field compares with the value.</summary>
+        public OperatorEnum Operator { get; private set; }
+
+        /// <summary>What the field is compared with (a text, number, date or ValueEnum).</summary>
+        public object Value { get; private set; }
+
+        /// <summary>The second value of a range (between); null for other comparisons.</summary>
+        public object Value2 { get; set; }
+
+        /// <summary>The parentheses that open before and close after the criterion.</summary>
+        public int LeftParentheses { get; private set; }
+        public int RightParentheses { get; private set; }
 
         /// <summary>Whether the record meets the criteria, each joined to the next by its logical operator (And before Or).</summary>
         internal static bool MatchesAll(Criteria[] criteria, Record record)
@@ -38,15 +61,15 @@ namespace Act.Framework.Lookups
 
         internal bool Matches(Record record)
         {
-            if (Operator.HasValue) return Compare(record.Get(FieldName));
+            if (compares) return Compare(record.Get(FieldName));
             object v = record.Get(FieldName);
-            return v != null && v.ToString().IndexOf(Value, System.StringComparison.OrdinalIgnoreCase) >= 0;
+            return v != null && v.ToString().IndexOf(Text ?? "", System.StringComparison.OrdinalIgnoreCase) >= 0;
         }
         private bool Compare(object v)
         {
             string text = v == null ? "" : v.ToString();
-            string value = Value ?? "";
-            switch (Operator.Value)
+            string value = Text ?? "";
+            switch (Operator)
             {
                 case OperatorEnum.IsNull: case OperatorEnum.IsNullValue: case OperatorEnum.IS_EMPTY: case OperatorEnum.DoesNotHaveValue:
                     return text.Length == 0;

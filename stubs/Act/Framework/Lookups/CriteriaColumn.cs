@@ -6,6 +6,9 @@ namespace Act.Framework.Lookups
         /// <summary>The column of the stand-in's table the field is stored in.</summary>
         internal readonly string Column;
         internal CriteriaColumn(string column) { Column = column; }
+
+        /// <summary>The field's name as the lookup dialog shows it (the stand-in's column name).</summary>
+        public string DisplayName { get { return Column; } }
         public override string ToString() { return Column; }
     }
 }

@@ -15,9 +15,59 @@ namespace Act.Framework.Lookups
             return new CriteriaColumn(field.ColumnName);
         }
 
+        /// <summary>The criteria column of a field given by its table (TBL_CONTACT or the table's name) and its column
+        /// (its real name, display name or alias).</summary>
+        public CriteriaColumn GetCriteriaColumn(string tableName, string columnName, bool isRealName)
+        {
+            string table = tableName ?? "";
+            if (table.StartsWith("TBL_", System.StringComparison.OrdinalIgnoreCase)) table = table.Substring(4);
+            foreach (System.Data.DataTable t in framework.Store.Data.Tables)
+                if (string.Equals(t.TableName, table, System.StringComparison.OrdinalIgnoreCase)) table = t.TableName;
+            return new CriteriaColumn(FieldSchema.FindColumn(framework.Store, table, columnName) ?? columnName);
+        }
+
+        /// <summary>Reads the criteria of a saved query (.QRY, .CRY, .GRY, .ORY): an XML file whose elements carry
+        /// Column, Operator (an OperatorEnum name), Value and, where given, LogicalOperator, LeftParens and RightParens.</summary>
+        public Criteria[] LoadLookupCriteria(System.IO.Stream stream)
+        {
+            System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
+            try { doc.Load(stream); }
+            catch (System.Xml.XmlException ex) { throw new LoadLookupException("The query file could not be read", ex); }
+            System.Collections.Generic.List<Criteria> list = new System.Collections.Generic.List<Criteria>();
+            foreach (System.Xml.XmlElement e in doc.SelectNodes("//*[@Column]"))
+            {
+                LogicalOperator logical = LogicalOperator.And;
+                OperatorEnum op = OperatorEnum.EqualTo;
+                if (e.HasAttribute("LogicalOperator")) logical = (LogicalOperator)System.Enum.Parse(typeof(LogicalOperator), e.GetAttribute("LogicalOperator"), true);
+                if (e.HasAttribute("Operator")) op = (OperatorEnum)System.Enum.Parse(typeof(OperatorEnum), e.GetAttribute("Operator"), true);
+                int left, right;
+                int.TryParse(e.GetAttribute("LeftParens"), out left);
+                int.TryParse(e.GetAttribute("RightParens"), out right);
+                list.Add(new Criteria(logical, left, right, new CriteriaColumn(e.GetAttribute("Column")), op, e.GetAttribute("Value")));
+            }
+            return list.ToArray();
+        }
+
         public ContactLookup LookupContactsReplace(Criteria[] criteria, bool includePrivate, bool includeUsers)
         {
+            if (criteria == null) throw new CriteriaValidationException("A lookup needs criteria");
             return new ContactLookup(criteria, framework);
+        }
+
+        /// <summary>A lookup of just the contacts of the list.</summary>
+        public ContactLookup LookupContacts(Act.Framework.Contacts.ContactList contacts)
+        {
+            return new ContactLookup(contacts, framework);
+        }
+
+        /// <summary>The contacts of the earlier lookup together with those that meet the criteria.</summary>
+        public ContactLookup LookupContactsAppend(Criteria[] criteria, ContactLookup lookup)
+        {
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> all = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            foreach (Act.Framework.Contacts.Contact c in lookup.GetContacts()) all.Add(c);
+            foreach (Act.Framework.Contacts.Contact c in new ContactLookup(criteria, framework).GetContacts())
+                if (!all.Exists(x => x.ID == c.ID)) all.Add(c);
+            return new ContactLookup(new Act.Framework.Contacts.ContactList(all), framework);
         }
 
         public CompanyLookup LookupCompaniesReplace(Criteria[] criteria) { return new CompanyLookup(criteria, framework); }

@@ -1,5 +1,10 @@
 // Stands in for Act.Framework.Lookups.ValueEnum (outside code that can't be had): special values a lookup criterion can compare with.
 namespace Act.Framework.Lookups
 {
-    public enum ValueEnum { Null, StringValue, EmptyString }
+    public enum ValueEnum
+    {
+        Null, StringValue, EmptyString, Value,
+        /// <summary>ACT!'s name of the blank value (pfMatches with it finds the empty fields).</summary>
+        pfBlank = EmptyString
+    }
 }

@@ -2,11 +2,29 @@
 // that the project's code can read and set a field by name, entity.Fields(name, isRealName).
 namespace Act.Framework.MutableEntities
 {
-    public class EntityFields
+    public class EntityFields : System.Collections.IEnumerable
     {
         private readonly Record record;
 
         internal EntityFields(Record record) { this.record = record; }
+
+        /// <summary>The fields of the record's table (custom-table fields for a record of a custom table).</summary>
+        public System.Collections.IEnumerator GetEnumerator()
+        {
+            System.Data.DataTable defs = record.Store.Table(Act.Framework.CustomEntities.CustomEntityDescriptorManager.DefinitionTable);
+            bool custom = defs != null && System.Array.Exists(defs.Select(), r => r.RowState != System.Data.DataRowState.Deleted && string.Equals(r["Name"] as string, record.Table, System.StringComparison.OrdinalIgnoreCase));
+            var fields = new System.Collections.Generic.List<MutableEntityFieldDescriptor>();
+            foreach (string c in FieldSchema.Columns(record.Store, record.Table))
+                fields.Add(custom ? new Act.Framework.CustomEntities.CustomEntityFieldDescriptor(record.Store, record.Table, c) : new MutableEntityFieldDescriptor(record.Store, record.Table, c));
+            return fields.GetEnumerator();
+        }
+
+        /// <summary>A field's value by name (as Fields(name, False)).</summary>
+        public object this[string name]
+        {
+            get { return this[name, false]; }
+            set { this[name, false] = value; }
+        }
 
         public object this[string name, bool isRealName]
         {

@@ -6,6 +6,10 @@ namespace Act.Framework.MutableEntities
     {
         RealName = 0,
         DisplayName = 1,
-        QualifiedRealName = 2
+        QualifiedRealName = 2,
+        /// <summary>The column name (TBL_X.COLUMN), looked up as a real name.</summary>
+        ColumnName = 3,
+        /// <summary>The column name of the database's views (OPPORTUNITY_NAME), looked up as a real name.</summary>
+        ViewName = 4
     }
 }

@@ -10,6 +10,45 @@ namespace Act.Framework.MutableEntities
         /// <summary>The fields of the manager's table, as the manager's own GetFieldDescriptors.</summary>
         public DBFieldDescriptor[] GetFieldDescriptors() { return FieldDescriptors(); }
 
+        /// <summary>The fields of the manager's table whose data type is one of the types.</summary>
+        public DBFieldDescriptor[] GetFieldDescriptors(Act.Framework.Database.FieldDataType[] fieldTypes)
+        {
+            System.Collections.Generic.List<DBFieldDescriptor> found = new System.Collections.Generic.List<DBFieldDescriptor>();
+            foreach (DBFieldDescriptor f in FieldDescriptors())
+                if (fieldTypes == null || System.Array.IndexOf(fieldTypes, f.ACTFieldType) >= 0) found.Add(f);
+            return found.ToArray();
+        }
+
+        /// <summary>The field of the name (a real name TBL_X.COLUMN or the column, a display name or an alias); Nothing when
+        /// the table has none.</summary>
+        public MutableEntityFieldDescriptor GetMutableEntityFieldDescriptor(string name)
+        {
+            if (name == null) return null;
+            string column = name.Substring(name.LastIndexOf('.') + 1);
+            foreach (DBFieldDescriptor f in FieldDescriptors())
+                if (string.Equals(f.ColumnName, column, System.StringComparison.OrdinalIgnoreCase) || string.Equals(f.Name, name, System.StringComparison.OrdinalIgnoreCase)
+                    || string.Equals(f.DisplayName, name, System.StringComparison.OrdinalIgnoreCase) || string.Equals(f.Alias, name, System.StringComparison.OrdinalIgnoreCase))
+                    return f as MutableEntityFieldDescriptor;
+            return null;
+        }
+
+        /// <summary>The field of the name, read as the name type says (a display name, else a real name).</summary>
+        public MutableEntityFieldDescriptor GetMutableEntityFieldDescriptor(string name, FieldNameType nameType)
+        {
+            if (nameType != FieldNameType.DisplayName) return GetMutableEntityFieldDescriptor(name);
+            foreach (DBFieldDescriptor f in FieldDescriptors())
+                if (string.Equals(f.DisplayName, name, System.StringComparison.OrdinalIgnoreCase)) return f as MutableEntityFieldDescriptor;
+            return null;
+        }
+
+        /// <summary>The field of the real name (TBL_X.COLUMN or the column); an error when there is none and throwIfNotFound.</summary>
+        public MutableEntityFieldDescriptor GetMutableEntityFieldDescriptor(string realName, bool throwIfNotFound)
+        {
+            MutableEntityFieldDescriptor f = GetMutableEntityFieldDescriptor(realName);
+            if (f == null && throwIfNotFound) throw new System.ArgumentException("No field " + realName, "realName");
+            return f;
+        }
+
         /// <summary>The manager's fields (each manager returns its own descriptors).</summary>
         protected abstract DBFieldDescriptor[] FieldDescriptors();
     }

@@ -6,6 +6,14 @@ namespace Act.Framework.Notes
     {
         public NoteFieldDescriptor() { }
 
+        /// <summary>A built-in field of notes: the IDs of the note's creator and manager (the Note table's
+        /// CreatedByID and ManagerID columns).</summary>
+        public NoteFieldDescriptor(NoteField field)
+        {
+            StoreTable = "Note";
+            StoreColumn = field == NoteField.CreatorId ? "CreatedByID" : field == NoteField.ManagerId ? "ManagerID" : field.ToString();
+        }
+
         internal NoteFieldDescriptor(DataStore store, string column) : base(store, "Note", column) { }
     }
 }

@@ -4,9 +4,10 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Notes
 {
-    public class NoteList : IEnumerable
+    public class NoteList : Act.Shared.Collections.DataList<Act.Shared.Collections.IData>
     {
         internal readonly List<Note> Items;
+        internal override IList InnerList { get { return Items; } }
 
         internal NoteList(IEnumerable<Note> notes) { Items = new List<Note>(notes); }
 

@@ -53,6 +53,72 @@ namespace Act.Framework.Notes
         }
 
         /// <summary>The note types of the database (the system's own).</summary>
+        /// <summary>The notes attached to a contact, company or group (through the note's ContactIDs, CompanyIDs
+        /// or GroupIDs), newest first.</summary>
+        public NoteList GetNotes(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity)
+        {
+            return GetNotes(sortCriteria, entity, null, true);
+        }
+
+        /// <summary>As above, those passing every filter; without includePrivate, other users' private notes are left out.</summary>
+        public NoteList GetNotes(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            IFilterCriteria[] filterCriteria, bool includePrivate)
+        {
+            return GetNotes(sortCriteria, entity, filterCriteria, null, false, includePrivate);
+        }
+
+        /// <summary>The notes of a record passing every filter (without includePrivate, other users' private ones left
+        /// out); for a company or group with AggregationType.Union (Nothing: None) also those of its contacts.</summary>
+        public NoteList GetNotes(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            object aggregation, IFilterCriteria[] filterCriteria, bool includePrivate)
+        {
+            bool union = aggregation != null && (Act.Framework.ComponentModel.AggregationType)aggregation == Act.Framework.ComponentModel.AggregationType.Union;
+            return GetNotes(sortCriteria, entity, filterCriteria, filterCriteria, union, includePrivate);
+        }
+
+        private NoteList GetNotes(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            IFilterCriteria[] filterCriteria, IFilterCriteria[] contactFilterCriteria, bool includeContacts, bool includePrivate)
+        {
+            List<Note> found = new List<Note>();
+            Guid me = framework.CurrentUser == null ? Guid.Empty : framework.CurrentUser.ContactID;
+            List<string> contacts = new List<string>();
+            if (entity != null && includeContacts)
+                foreach (string id in entity.Record.Get("ContactIDs", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) contacts.Add(id.Trim());
+            if (entity != null)
+                foreach (Record r in framework.Store.Records(Table))
+                {
+                    if (!includePrivate && r.Get("IsPrivate", false) && r.Get("CreatedByID", Guid.Empty) != me) continue;
+                    if (r.LinksTo(entity.Record.Table + "IDs", entity.ID) && FilterClause.PassesAll(filterCriteria, r)) found.Add(new Note(r));
+                    else if (contacts.Exists(id => r.LinksTo("ContactIDs", new Guid(id))) && FilterClause.PassesAll(contactFilterCriteria, r)) found.Add(new Note(r));
+                }
+            found.Sort((x, y) => y.Record.Get("DisplayDate", DateTime.MinValue).CompareTo(x.Record.Get("DisplayDate", DateTime.MinValue)));
+            return new NoteList(found);
+        }
+
+        /// <summary>A new note (a plain note of now, made and managed by the user logged on); Update() writes it.</summary>
+        public Note CreateNote()
+        {
+            Record r = new Record(framework.Store, Table, null);
+            r.Set("DisplayDate", DateTime.Now);
+            r.Set("NoteTypeID", (int)SystemNoteType.Note);
+            r.Set("IsPrivate", false);
+            if (framework.CurrentUser != null)
+            {
+                r.Set("CreatedByID", framework.CurrentUser.ContactID);
+                r.Set("ManagerID", framework.CurrentUser.ContactID);
+            }
+            return new Note(r);
+        }
+
+        /// <summary>The fields of the Note table.</summary>
+        public NoteFieldDescriptor[] GetFieldDescriptors()
+        {
+            List<NoteFieldDescriptor> all = new List<NoteFieldDescriptor>();
+            foreach (string c in FieldSchema.Columns(framework.Store, Table))
+                all.Add(new NoteFieldDescriptor(framework.Store, c));
+            return all.ToArray();
+        }
+
         public NoteType[] GetNoteTypes()
         {
             List<NoteType> types = new List<NoteType>();

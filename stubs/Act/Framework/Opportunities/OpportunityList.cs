@@ -4,9 +4,10 @@ using System.Collections.Generic;
 
 namespace Act.Framework.Opportunities
 {
-    public class OpportunityList : IEnumerable
+    public class OpportunityList : Act.Shared.Collections.DataList<Act.Shared.Collections.IData>
     {
         internal readonly List<Opportunity> Items;
+        internal override IList InnerList { get { return Items; } }
 
         public OpportunityList() { Items = new List<Opportunity>(); }
 

@@ -37,7 +37,59 @@ namespace Act.Framework.Opportunities
         }
         public OpportunityList GetOpportunityAsOpportunityList(Opportunity opportunity) { return new OpportunityList(new[] { opportunity }); }
         /// <summary>A new opportunity; Update() writes it to the database.</summary>
-        public Opportunity CreateOpportunity() { return new Opportunity(new Record(framework.Store, "Opportunity", null)); }
+        /// <summary>The opportunities of a contact (its ContactID), company or group (their CompanyIDs, GroupIDs)
+        /// that pass every filter.</summary>
+        public OpportunityList GetOpportunitiesByContact(System.Guid contactId) { return Linked("ContactID", contactId, null); }
+        public OpportunityList GetOpportunitiesByContact(System.Guid contactId, Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)
+        { return Linked("ContactID", contactId, filterCriteria); }
+        public OpportunityList GetOpportunitiesByCompany(System.Guid companyId, Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)
+        { return Linked("CompanyIDs", companyId, filterCriteria); }
+        public OpportunityList GetOpportunitiesByGroup(System.Guid groupId, Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)
+        { return Linked("GroupIDs", groupId, filterCriteria); }
+
+        private OpportunityList Linked(string idsField, System.Guid id, IFilterCriteria[] filterCriteria)
+        {
+            List<Opportunity> found = new List<Opportunity>();
+            foreach (Record r in framework.Store.Records("Opportunity"))
+                if (r.LinksTo(idsField, id) && FilterClause.PassesAll(filterCriteria, r)) found.Add(new Opportunity(r));
+            return new OpportunityList(found);
+        }
+
+        public Opportunity CreateOpportunity()
+        {
+            Record r = new Record(framework.Store, "Opportunity", null);
+            r.Set("CreateDate", System.DateTime.Now);
+            r.Set("OpenDate", System.DateTime.Today);
+            if (framework.CurrentUser != null) { r.Set("Creator", framework.CurrentUser.Name); r.Set("RecordManagerID", framework.CurrentUser.ID); }
+            return new Opportunity(r);
+        }
+
+        /// <summary>A new opportunity, as CreateOpportunity.</summary>
+        public Opportunity CreateEntity() { return CreateOpportunity(); }
+
+        /// <summary>All opportunities, in the order of the database.</summary>
+        public OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new OpportunityList(GetAll()); }
+
+        /// <summary>The opportunities of the given IDs (Guids) that exist, in the order of the IDs. (Generic so that
+        /// GetOpportunities(Nothing) still means all opportunities.)</summary>
+        public OpportunityList GetOpportunities<TId>(TId[] ids) where TId : struct
+        {
+            return GetOpportunitiesByID(null, ids == null ? null : System.Array.ConvertAll(ids, id => (System.Guid)(object)id));
+        }
+
+        /// <summary>The opportunities of the given IDs that exist, in the order of the IDs.</summary>
+        public OpportunityList GetOpportunities(System.Guid[] ids, Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetOpportunitiesByID(sortCriteria, ids); }
+
+        /// <summary>The name shown for a status (Won, Lost, Inactive, Open; Closed for the closed states).</summary>
+        public string GetPreferredStatusString(OpportunityStatus status)
+        {
+            switch (status)
+            {
+                case OpportunityStatus.ClosedWon: return "Closed - Won";
+                case OpportunityStatus.ClosedLost: return "Closed - Lost";
+                default: return status.ToString();
+            }
+        }
         /// <summary>The opportunities of the given IDs that exist, in the order of the IDs.</summary>
         public OpportunityList GetOpportunitiesByID(Act.Shared.Collections.SortCriteria[] sortCriteria, System.Guid[] ids)
         {

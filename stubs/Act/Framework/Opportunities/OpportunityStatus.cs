@@ -8,6 +8,7 @@ namespace Act.Framework.Opportunities
         Lost,
         Inactive,
         ClosedWon,
-        ClosedLost
+        ClosedLost,
+        Closed
     }
 }

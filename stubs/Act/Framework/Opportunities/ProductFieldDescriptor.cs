@@ -1,7 +1,7 @@
 // Stands in for Act.Framework.Opportunities.ProductFieldDescriptor: a field of the Product table.
 namespace Act.Framework.Opportunities
 {
-    public class ProductFieldDescriptor : Act.Framework.ComponentModel.DBFieldDescriptor
+    public class ProductFieldDescriptor : Act.Framework.MutableEntities.MutableEntityFieldDescriptor
     {
         public ProductFieldDescriptor() { }
 

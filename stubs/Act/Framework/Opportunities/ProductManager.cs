@@ -9,7 +9,47 @@ namespace Act.Framework.Opportunities
     {
         private readonly ActFramework framework;
 
-        internal ProductManager(ActFramework framework) { this.framework = framework; }
+        internal ProductManager(ActFramework framework)
+        {
+            this.framework = framework;
+            // The catalogue and the product lines of the opportunities: tables made (and read from the data file) on first use.
+            AddTable(framework.Store, "Product", "Name", "ItemNumber", "Type", "Price:Decimal", "Cost:Decimal", "CreateDate:DateTime", "EditDate:DateTime");
+            AddTable(framework.Store, "OpportunityProduct", "Name", "ItemNumber", "Type", "ProductID:Guid", "Quantity:Decimal", "Cost:Decimal",
+                     "Price:Decimal", "Discount:Decimal", "CreateDate:DateTime", "EditDate:DateTime", "OpportunityIDs");
+        }
+
+        private static void AddTable(DataStore store, string name, params string[] columns)
+        {
+            if (store.Table(name) != null) return;
+            System.Data.DataTable t = store.Data.Tables.Add(name);
+            t.Columns.Add("ID", typeof(System.Guid));
+            foreach (string c in columns)
+            {
+                string[] p = c.Split(':');
+                t.Columns.Add(p[0], p.Length > 1 ? System.Type.GetType("System." + p[1]) : typeof(string));
+            }
+            store.ReadRows(t);
+        }
+
+        /// <summary>The products of the catalogue, in the order of the database.</summary>
+        public List<Product> GetProducts()
+        {
+            List<Product> all = new List<Product>();
+            foreach (Record r in framework.Store.Records("Product")) all.Add(new Product(r));
+            return all;
+        }
+
+        /// <summary>The products of the catalogue (the stand-in does not sort them).</summary>
+        public List<Product> GetProducts(Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetProducts(); }
+
+        /// <summary>A new product of the catalogue; Update() writes it.</summary>
+        public Product CreateProduct() { return new Product(new Record(framework.Store, "Product", null)); }
+
+        /// <summary>The product lines of the opportunity (those whose OpportunityIDs hold it).</summary>
+        public Act.Framework.CustomEntities.CustomEntityList<OpportunityProduct> GetOpportunityProduct(System.Guid opportunityId)
+        {
+            return OpportunityProductManager.Select(r => r.LinksTo("OpportunityIDs", opportunityId), null);
+        }
 
         /// <summary>The fields of the Product table (none where the database has no products table).</summary>
         public DBFieldDescriptor[] GetFieldDescriptors()

@@ -15,6 +15,10 @@ namespace Act.Framework.Roles
 
         public override int GetHashCode() { return Name.ToUpperInvariant().GetHashCode(); }
 
+        /// <summary>Roles of one name are equal (as Equals); null equals only null.</summary>
+        public static bool operator ==(Role a, Role b) { return ReferenceEquals(a, null) ? ReferenceEquals(b, null) : a.Equals(b); }
+        public static bool operator !=(Role a, Role b) { return !(a == b); }
+
         public override string ToString() { return Name; }
     }
 }

@@ -10,7 +10,10 @@ namespace Act.Framework.SupplementalFiles
         Opportunity,
         Activity,
         History,
+        /// <summary>A contact's history (the same as History).</summary>
+        ContactHistory = History,
         Note,
-        ActivityHistory
+        ActivityHistory,
+        File
     }
 }

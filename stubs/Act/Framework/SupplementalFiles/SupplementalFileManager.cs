@@ -6,6 +6,9 @@ namespace Act.Framework.SupplementalFiles
     {
         public SupplementalFileLocation Workgroup { get; private set; }
 
+        /// <summary>The handler of a long task's progress notices (a backup's).</summary>
+        public delegate void ProgressEventHandler(ProgressInfoEventArgs e);
+
         internal SupplementalFileManager(string databaseFile)
         {
             string dir = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(databaseFile)),
@@ -34,6 +37,12 @@ namespace Act.Framework.SupplementalFiles
                 System.IO.File.Copy(filePath, target);
             }
             return new Attachment { FileName = target, DisplayName = string.IsNullOrEmpty(displayName) ? System.IO.Path.GetFileName(filePath) : displayName };
+        }
+
+        /// <summary>An attachment that points at the file where it is (a shortcut: nothing is copied).</summary>
+        public Attachment CreateShortcutAttachment(AttachmentMate mate, string filePath, string displayName, bool option)
+        {
+            return CreateAttachment(mate, filePath, displayName, true);
         }
     }
 }

@@ -20,6 +20,12 @@ namespace Act.Framework.Users
 
         internal Guid ContactID { get { return Record.Get<Guid>("ContactID", Guid.Empty); } }
 
+        /// <summary>Whether the user may log on: Inactive where the user's Status column says so, else Active.</summary>
+        public Status Status
+        {
+            get { return string.Equals(Record.Get<string>("Status", ""), "Inactive", StringComparison.OrdinalIgnoreCase) ? Status.Inactive : Status.Active; }
+        }
+
         public override string ToString() { return Name; }
     }
 }

@@ -16,6 +16,12 @@ namespace Act.Shared.Collections
 
         public System.ComponentModel.ListSortDirection Direction { get; private set; }
 
+        /// <summary>The field records are ordered by (as Field).</summary>
+        public System.ComponentModel.PropertyDescriptor Property { get { return Field; } }
+
+        /// <summary>The direction records are ordered in (as Direction).</summary>
+        public System.ComponentModel.ListSortDirection Order { get { return Direction; } }
+
         /// <summary>Orders two records by the criteria in turn (the first that tells them apart decides).</summary>
         internal static int Compare(SortCriteria[] criteria, object x, object y)
         {

@@ -3,5 +3,11 @@ namespace Act.Shared.ComponentModel
 {
     public class LayoutToolboxItemFriendlyName : System.Attribute
     {
+        public LayoutToolboxItemFriendlyName() { }
+
+        /// <summary>The name the layout designer's toolbox shows for the component.</summary>
+        public LayoutToolboxItemFriendlyName(string friendlyName) { FriendlyName = friendlyName; }
+
+        public string FriendlyName { get; }
     }
 }

@@ -7,7 +7,7 @@ namespace Act.UI.Core
 {
     public class CommandBarControl
     {
-        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText, TextAndIcon, ImageOnly, ImageInMenu, ImageAndTextOnly }
+        public enum ItemDisplayStyle { Text, TextOnly, IconAndText, BothText, ImageAndText, TextAndIcon, ImageOnly, ImageInMenu, ImageAndTextOnly, Icon }
 
         /// <summary>What an item's Click runs: the item and empty event data (a Visual Basic handler may
         /// take (sender, e) or no arguments).</summary>
@@ -39,8 +39,9 @@ namespace Act.UI.Core
         public bool IsCollapsible { get; set; }
         public System.Drawing.Image LargeImage { get; set; }
         public System.Drawing.Image SmallImage { get; set; }
-        /// <summary>The item this one is a sub-item of (set by AddSubItem).</summary>
-        public CommandBarControl Parent { get; set; }
+        /// <summary>What holds this item: the item it is a sub-item of (set by AddSubItem), or the control
+        /// collection of the bar it is a top item of (plug-ins set it before they add the item there).</summary>
+        public object Parent { get; set; }
         public System.Windows.Forms.Keys[] ShortcutKeys { get; set; } = new System.Windows.Forms.Keys[0];
 
         internal static void Changed() { if (AnyChanged != null) AnyChanged(null, EventArgs.Empty); }

@@ -34,7 +34,7 @@ namespace Act.UI.Core
         public void Remove(CommandBarControl c)
         {
             if (Items.Remove(c)) CommandBarControl.Changed();
-            else if (c != null && c.Parent != null) c.Parent.RemoveSubItem(c);
+            else if (c != null && c.Parent is CommandBarControl) ((CommandBarControl)c.Parent).RemoveSubItem(c);
         }
 
         public IEnumerator GetEnumerator() { return Items.GetEnumerator(); }

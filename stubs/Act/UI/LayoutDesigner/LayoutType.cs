@@ -7,6 +7,15 @@ namespace Act.UI.LayoutDesigner
         CompanyLayout,
         GroupLayout,
         OpportunityLayout,
-        OpportunityDetail
+        OpportunityDetail,
+        /// <summary>A layout that ships with ACT! (not one the users designed).</summary>
+        BuiltIn,
+        /// <summary>The current detail view's layout file (.lay); read here as the contact layout.</summary>
+        Lay,
+        // The detail views' names for the same layouts.
+        ContactDetailView = ContactLayout,
+        CompanyDetailView = CompanyLayout,
+        GroupDetailView = GroupLayout,
+        OpportunityDetailView = OpportunityLayout
     }
 }

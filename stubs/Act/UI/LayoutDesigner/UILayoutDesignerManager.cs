@@ -26,5 +26,14 @@ namespace Act.UI.LayoutDesigner
                 : System.IO.Path.Combine(System.IO.Path.Combine(framework.SupplementalFileManager.Workgroup.Path.ToString(), "Layouts"), name);
             return new LayoutFileInfo(file, layoutType);
         }
+
+        /// <summary>Adds the page to the tabs below the current detail view's layout.</summary>
+        public void AddTabToCurrentLayout(System.Windows.Forms.TabPage page)
+        {
+            System.Windows.Forms.Control view = app.CurrentView;
+            System.Windows.Forms.TabControl tabs = view == null ? null : view.Controls["Tabs"] as System.Windows.Forms.TabControl;
+            if (tabs == null) throw new System.InvalidOperationException("The current view has no layout tabs");
+            tabs.TabPages.Add(page);
+        }
     }
 }

@@ -6,6 +6,8 @@ namespace DevComponents.DotNetBar.Controls
         private readonly ElementStyle style = new ElementStyle();
         public System.Drawing.Color CanvasColor { get; set; }
         public eDotNetBarStyle ColorSchemeStyle { get; set; }
+        /// <summary>Whether the panel draws a shadow (kept; the stand-in draws none).</summary>
+        public bool IsShadowEnabled { get; set; }
         [System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)]
         public ElementStyle Style { get { return style; } }
     }

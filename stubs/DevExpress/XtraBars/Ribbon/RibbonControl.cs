@@ -3,5 +3,80 @@ namespace DevExpress.XtraBars.Ribbon
 {
     public class RibbonControl : System.Windows.Forms.Control
     {
+        private readonly System.Windows.Forms.FlowLayoutPanel strip = new System.Windows.Forms.FlowLayoutPanel();
+
+        public RibbonControl()
+        {
+            Dock = System.Windows.Forms.DockStyle.Top;
+            strip.Dock = System.Windows.Forms.DockStyle.Fill;
+            strip.WrapContents = false;
+            Controls.Add(strip);
+            ExpandCollapseItem = new RibbonExpandCollapseItem();
+            SearchEditItem = new RibbonSearchEditItem();
+        }
+
+        public RibbonBarItems Items { get; } = new RibbonBarItems();
+        public RibbonPageCollection Pages { get; } = new RibbonPageCollection();
+        public RibbonQuickAccessToolbar Toolbar { get; } = new RibbonQuickAccessToolbar();
+        public RibbonExpandCollapseItem ExpandCollapseItem { get; }
+        public RibbonSearchEditItem SearchEditItem { get; }
+
+        /// <summary>The look-and-feel controller the ribbon takes its style from, as set.</summary>
+        public DevExpress.XtraBars.BarAndDockingController Controller { get; set; }
+        public int MaxItemId { get; set; }
+        public bool AllowMdiChildButtons { get; set; } = true;
+        public bool AllowMinimizeRibbon { get; set; } = true;
+        public bool ShowQatLocationSelector { get; set; } = true;
+        public bool ShowToolbarCustomizeItem { get; set; } = true;
+        public DevExpress.Utils.DefaultBoolean DrawGroupCaptions { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean ShowApplicationButton { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean ShowDisplayOptionsMenuButton { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean ShowExpandCollapseButton { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean ShowMoreCommandsButton { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public ShowPageHeadersMode ShowPageHeadersMode { get; set; }
+        public RibbonQuickAccessToolbarLocation ToolbarLocation { get; set; }
+        public RibbonControlStyle RibbonStyle { get; set; }
+        public bool ShowItemCaptionsInPageHeader { get; set; }
+        public DevExpress.Utils.DefaultBoolean ShowPageHeadersInFormCaption { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean TransparentEditorsMode { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        /// <summary>The control shown below the application button when it is pressed.</summary>
+        public System.Windows.Forms.Control ApplicationButtonDropDownControl { get; set; }
+
+        /// <summary>Lays out the first visible page: one button per visible item of its visible groups; a
+        /// button click raises the item's ItemClick.</summary>
+        public void RefreshItems()
+        {
+            strip.Controls.Clear();
+            foreach (RibbonPage page in Pages)
+            {
+                if (!page.Visible) continue;
+                foreach (RibbonPageGroup group in page.Groups)
+                {
+                    if (!group.Visible) continue;
+                    foreach (DevExpress.XtraBars.BarItemLink link in group.ItemLinks)
+                    {
+                        DevExpress.XtraBars.BarItem item = link.Item;
+                        if (item == null || item.Visibility == DevExpress.XtraBars.BarItemVisibility.Never) continue;
+                        var button = new System.Windows.Forms.Button
+                        {
+                            Text = item.Caption,
+                            Image = item.ImageOptions.Image,
+                            Enabled = item.Enabled,
+                            AutoSize = true,
+                            Tag = item
+                        };
+                        button.Click += (sender, e) => item.PerformClick();
+                        strip.Controls.Add(button);
+                    }
+                }
+                break;
+            }
+        }
+
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            RefreshItems();
+        }
     }
 }

@@ -3,5 +3,11 @@ namespace DevExpress.XtraBars.Ribbon
 {
     public class RibbonPage
     {
+        public string Name { get; set; }
+        public string Text { get; set; }
+        public bool Visible { get; set; } = true;
+
+        /// <summary>The page's groups, in order.</summary>
+        public RibbonPageGroupCollection Groups { get; } = new RibbonPageGroupCollection();
     }
 }

@@ -4,5 +4,6 @@ namespace DevExpress.XtraBars.Ribbon
     public class RibbonPageCategory
     {
         public string Text { get; set; }
+        public string Name { get; set; }
     }
 }

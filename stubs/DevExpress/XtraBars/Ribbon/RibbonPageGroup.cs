@@ -3,5 +3,17 @@ namespace DevExpress.XtraBars.Ribbon
 {
     public class RibbonPageGroup
     {
+        private DevExpress.XtraBars.BarItemImageOptions imageOptions;
+
+        public string Name { get; set; }
+        public string Text { get; set; }
+        public bool Visible { get; set; } = true;
+        public RibbonPageGroupAlignment Alignment { get; set; }
+        public DevExpress.Utils.DefaultBoolean CaptionButtonVisible { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+
+        /// <summary>The items the group shows, in order.</summary>
+        public RibbonPageGroupItemLinkCollection ItemLinks { get; } = new RibbonPageGroupItemLinkCollection();
+
+        public DevExpress.XtraBars.BarItemImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new DevExpress.XtraBars.BarItemImageOptions()); } }
     }
 }

@@ -2,7 +2,7 @@
 // its value and the index of its image in the list's ImageList.
 namespace DevExpress.XtraEditors.Controls
 {
-    public class ImageListBoxItem
+    public class ImageListBoxItem : ListBoxItem
     {
         public ImageListBoxItem() : this(null, -1) { }
 
@@ -13,8 +13,6 @@ namespace DevExpress.XtraEditors.Controls
             Value = value;
             ImageIndex = imageIndex;
         }
-
-        public object Value { get; set; }
 
         public int ImageIndex { get; set; }
 

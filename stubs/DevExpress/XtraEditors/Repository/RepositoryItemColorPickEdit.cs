@@ -10,6 +10,10 @@ namespace DevExpress.XtraEditors.Repository
 
         /// <summary>The colour picked by "Automatic".</summary>
         public System.Drawing.Color AutomaticColor { get; set; } = System.Drawing.Color.Black;
+        public System.Drawing.Color AutomaticBorderColor { get; set; }
+        public DevExpress.XtraEditors.Controls.BorderStyles ButtonsStyle { get; set; }
+        public bool ShowSystemColors { get; set; } = true;
+        public bool ShowWebColors { get; set; } = true;
 
         /// <summary>True: the editor's height follows its font.</summary>
         public bool AutoHeight { get; set; } = true;

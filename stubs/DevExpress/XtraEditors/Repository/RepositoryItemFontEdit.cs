@@ -3,5 +3,10 @@ namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemFontEdit
     {
+        public string Name { get; set; }
+        public bool AutoHeight { get; set; } = true;
+
+        /// <summary>The editor's buttons, as set.</summary>
+        public DevExpress.XtraEditors.Controls.EditorButtonCollection Buttons { get; } = new DevExpress.XtraEditors.Controls.EditorButtonCollection();
     }
 }

@@ -17,6 +17,15 @@ namespace DevExpress.XtraEditors.Repository
             set { passwordChar = value; if (owner != null) owner.PasswordChar = value; }
         }
 
+        private bool readOnly;
+
+        /// <summary>The editor takes no typing; kept, and written to the text box it belongs to.</summary>
+        public bool ReadOnly
+        {
+            get { return readOnly; }
+            set { readOnly = value; if (owner != null) owner.ReadOnly = value; }
+        }
+
         private readonly DevExpress.Utils.AppearanceObject appearance = new DevExpress.Utils.AppearanceObject();
         private readonly DevExpress.XtraEditors.Mask.MaskProperties mask = new DevExpress.XtraEditors.Mask.MaskProperties();
         private readonly DevExpress.XtraEditors.Mask.MaskSettings maskSettings = new DevExpress.XtraEditors.Mask.MaskSettings();

@@ -3,6 +3,5 @@ namespace DevExpress.XtraReports.UI
 {
     public class Band : XRControl
     {
-        public float HeightF { get; set; }
     }
 }

@@ -11,6 +11,29 @@ namespace DevExpress.XtraReports.UI
 
         public void AddRange(Band[] bands) { foreach (var b in bands) Add(b); }
 
+        /// <summary>The first band of a kind (null when there is none).</summary>
+        public Band this[BandKind kind]
+        {
+            get
+            {
+                foreach (Band b in this)
+                    if (KindOf(b) == kind) return b;
+                return null;
+            }
+        }
+
+        private static BandKind KindOf(Band b)
+        {
+            if (b is DetailBand) return BandKind.Detail;
+            if (b is DetailReportBand) return BandKind.DetailReport;
+            if (b is GroupHeaderBand) return BandKind.GroupHeader;
+            if (b is GroupFooterBand) return BandKind.GroupFooter;
+            if (b is ReportHeaderBand) return BandKind.ReportHeader;
+            if (b is TopMarginBand) return BandKind.TopMargin;
+            if (b is BottomMarginBand) return BandKind.BottomMargin;
+            return BandKind.PageHeader;
+        }
+
         protected override void InsertItem(int index, Band item)
         {
             if (item != null && owner != null) item.Parent = owner;

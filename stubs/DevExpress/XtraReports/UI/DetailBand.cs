@@ -3,5 +3,9 @@ namespace DevExpress.XtraReports.UI
 {
     public class DetailBand : Band
     {
+        public MultiColumn MultiColumn { get; } = new MultiColumn();
+
+        /// <summary>The fields the band's rows are sorted by.</summary>
+        public GroupFieldCollection SortFields { get; } = new GroupFieldCollection();
     }
 }

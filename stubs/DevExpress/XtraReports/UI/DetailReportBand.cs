@@ -4,6 +4,7 @@ namespace DevExpress.XtraReports.UI
     public class DetailReportBand : Band
     {
         public string DataMember { get; set; }
+        public ReportPrintOptions ReportPrintOptions { get; } = new ReportPrintOptions();
         public BandCollection Bands { get; } = new BandCollection();
     }
 }

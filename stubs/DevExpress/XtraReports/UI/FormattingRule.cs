@@ -5,5 +5,8 @@ namespace DevExpress.XtraReports.UI
     {
         public string Name { get; set; }
         public string Condition { get; set; }
+
+        /// <summary>The look a control takes where the condition holds.</summary>
+        public Formatting Formatting { get; } = new Formatting();
     }
 }

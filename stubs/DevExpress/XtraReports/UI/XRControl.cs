@@ -7,12 +7,16 @@ namespace DevExpress.XtraReports.UI
         public XRControl() { Controls = new XRControlCollection(this); }
 
         public string Name { get; set; }
+
+        /// <summary>The kind of control (its type's name).</summary>
+        public string ControlType { get { return GetType().Name; } }
         public virtual string Text { get; set; }
         public bool Visible { get; set; } = true;
         public XRControlCollection Controls { get; }
         public System.Drawing.Font Font { get; set; }
         public System.Drawing.Color BackColor { get; set; }
         public System.Drawing.Color ForeColor { get; set; }
+        public System.Drawing.Color BorderColor { get; set; }
         public DevExpress.XtraPrinting.PaddingInfo Padding { get; set; }
         public DevExpress.XtraPrinting.TextAlignment TextAlignment { get; set; }
         public DevExpress.XtraPrinting.BorderSide Borders { get; set; }
@@ -20,6 +24,49 @@ namespace DevExpress.XtraReports.UI
         public DevExpress.Utils.PointFloat LocationFloat { get; set; }
         public XRControlScripts Scripts { get; } = new XRControlScripts();
         public StyleUsage StylePriority { get; } = new StyleUsage();
+
+        // Size and place, as parts of SizeF and LocationFloat.
+        public float WidthF { get { return SizeF.Width; } set { SizeF = new System.Drawing.SizeF(value, SizeF.Height); } }
+        public float HeightF { get { return SizeF.Height; } set { SizeF = new System.Drawing.SizeF(SizeF.Width, value); } }
+        public int Height { get { return (int)HeightF; } set { HeightF = value; } }
+        public float LeftF { get { return LocationFloat == null ? 0f : LocationFloat.X; } set { LocationFloat = new DevExpress.Utils.PointFloat(value, TopF); } }
+        public float TopF { get { return LocationFloat == null ? 0f : LocationFloat.Y; } set { LocationFloat = new DevExpress.Utils.PointFloat(LeftF, value); } }
+
+        // Text layout and style names, kept as set.
+        public bool CanGrow { get; set; } = true;
+        public bool WordWrap { get; set; } = true;
+        public string StyleName { get; set; } = "";
+        public string OddStyleName { get; set; } = "";
+        public string EvenStyleName { get; set; } = "";
+        public string TextFormatString { get; set; } = "";
+        public string Bookmark { get; set; } = "";
+        public DevExpress.XtraPrinting.BorderDashStyle BorderDashStyle { get; set; }
+
+        /// <summary>The control's properties bound to data members.</summary>
+        public XRBindingCollection DataBindings { get; } = new XRBindingCollection();
+
+        /// <summary>The summary the control shows (none: the bound value).</summary>
+        public XRSummary Summary { get; set; } = new XRSummary();
+
+        public XRFormattingRuleCollection FormattingRules { get; } = new XRFormattingRuleCollection();
+
+        /// <summary>The control of this name among this one's controls (and, with recursive, theirs and their bands').</summary>
+        public XRControl FindControl(string name, bool recursive)
+        {
+            foreach (XRControl c in Controls)
+            {
+                if (c.Name == name) return c;
+                if (recursive) { XRControl found = c.FindControl(name, true); if (found != null) return found; }
+            }
+            XtraReport report = this as XtraReport;
+            if (report != null)
+                foreach (Band b in report.Bands)
+                {
+                    if (b.Name == name) return b;
+                    if (recursive) { XRControl found = b.FindControl(name, true); if (found != null) return found; }
+                }
+            return null;
+        }
 
         /// <summary>The control (band or report) this one sits in.</summary>
         public XRControl Parent { get; internal set; }

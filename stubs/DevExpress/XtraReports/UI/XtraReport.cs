@@ -18,9 +18,54 @@ namespace DevExpress.XtraReports.UI
         public DevExpress.XtraReports.ScriptLanguage ScriptLanguage { get; set; }
         public System.Drawing.Printing.Margins Margins { get; set; } = new System.Drawing.Printing.Margins(100, 100, 100, 100);
         public FormattingRuleSheet FormattingRuleSheet { get; } = new FormattingRuleSheet();
-        public DevExpress.XtraPrinting.PrintingSystem PrintingSystem { get; } = new DevExpress.XtraPrinting.PrintingSystem();
+        private DevExpress.XtraPrinting.PrintingSystem printingSystem;
+
+        /// <summary>The report's document: page count and exports of its data.</summary>
+        public DevExpress.XtraPrinting.PrintingSystem PrintingSystem { get { return printingSystem ?? (printingSystem = new DevExpress.XtraPrinting.PrintingSystem { Source = () => DataTable() }); } }
+
+        /// <summary>The table the report prints: the data source's (its data member's, else its first) table.</summary>
+        internal System.Data.DataTable DataTable()
+        {
+            System.Data.DataSet set = DataSource as System.Data.DataSet;
+            if (set != null && set.Tables.Count > 0)
+                return !string.IsNullOrEmpty(DataMember) && set.Tables.Contains(DataMember) ? set.Tables[DataMember] : set.Tables[0];
+            return DataSource as System.Data.DataTable;
+        }
 
         public override XtraReport Report { get { return this; } }
+
+        public bool Landscape { get; set; }
+
+        /// <summary>The page width in hundredths of an inch: US Letter, turned when Landscape.</summary>
+        public int PageWidth { get { return Landscape ? 1100 : 850; } }
+        public int PageHeight { get { return Landscape ? 850 : 1100; } }
+
+        public XRWatermark Watermark { get; } = new XRWatermark();
+        public WatermarkCollection Watermarks { get; } = new WatermarkCollection();
+        public string ScriptsSource { get; set; } = "";
+        public XRControlStyleSheet StyleSheet { get; } = new XRControlStyleSheet();
+        public CalculatedFieldCollection CalculatedFields { get; } = new CalculatedFieldCollection();
+
+        /// <summary>The pages CreateDocument made.</summary>
+        public System.Collections.Generic.List<object> Pages { get; } = new System.Collections.Generic.List<object>();
+
+        /// <summary>Builds the document: raises BeforePrint (where reports fetch their data) and lays the data
+        /// table out as pages of 40 rows (one page when it has none).</summary>
+        public void CreateDocument() { CreateDocument(true); }
+
+        public void CreateDocument(bool buildPagesInBackground)
+        {
+            OnBeforePrint(new System.Drawing.Printing.PrintEventArgs());
+            System.Data.DataTable table = DataTable();
+            int rows = table == null ? 0 : table.Rows.Count;
+            Pages.Clear();
+            int count = System.Math.Max(1, (rows + 39) / 40);
+            for (int i = 0; i < count; i++) Pages.Add(i + 1);
+            PrintingSystem.PageCount = count;
+        }
+
+        /// <summary>Saves the layout (as SaveLayout).</summary>
+        public void SaveLayoutToXml(string fileName) { SaveLayout(fileName); }
 
         protected virtual void SerializeProperties(DevExpress.XtraReports.Serialization.XRSerializer serializer) { }
         protected virtual void DeserializeProperties(DevExpress.XtraReports.Serialization.XRSerializer serializer) { }

@@ -20,6 +20,21 @@ namespace Janus.Windows.ButtonBar
 
         public AlphaMode AlphaMode { get; set; }
 
+        // Settings of the bar's look, kept as set.
+        public new BorderStyle BorderStyle { get; set; }
+        public bool HeaderGroupVisible { get; set; } = true;
+        public ItemAppearance ItemAppearance { get; set; }
+        public System.Drawing.Size LargeImageSize { get; set; } = new System.Drawing.Size(32, 32);
+        public System.Drawing.Size SmallImageSize { get; set; } = new System.Drawing.Size(16, 16);
+        public Office2007ColorScheme Office2007ColorScheme { get; set; }
+        public System.Drawing.Color Office2007CustomColor { get; set; }
+        public SelectionArea SelectionArea { get; set; }
+        public bool ShadowOnHover { get; set; }
+        public VisualStyle VisualStyle { get; set; }
+
+        /// <summary>The key the bar's settings are saved under.</summary>
+        public string SettingsKey { get; set; }
+
         /// <summary>Writes the groups and items to the stream (XML).</summary>
         public void SaveLayoutFile(System.IO.Stream stream)
         {

@@ -22,6 +22,9 @@ namespace Janus.Windows.ButtonBar
 
         public string Text { get; set; }
 
+        /// <summary>Where the group's header text sits.</summary>
+        public Alignment TextAlignment { get; set; }
+
         public ButtonBarItemCollection Items
         {
             get { return items; }

@@ -18,5 +18,21 @@ namespace Janus.Windows.ButtonBar
             base.InsertItem(index, item);
             owner.Invalidate();
         }
+
+        public void AddRange(ButtonBarGroup[] items)
+        {
+            foreach (ButtonBarGroup item in items) Add(item);
+        }
+
+        /// <summary>The group of that key, or null.</summary>
+        public ButtonBarGroup this[string key]
+        {
+            get
+            {
+                foreach (ButtonBarGroup item in this)
+                    if (item.Key == key) return item;
+                return null;
+            }
+        }
     }
 }

@@ -19,6 +19,14 @@ namespace Janus.Windows.ButtonBar
 
         public string Text { get; set; }
 
+        public string ToolTipText { get; set; }
+
+        /// <summary>The item's picture (drawn beside its text).</summary>
+        public System.Drawing.Image Image { get; set; }
+
+        /// <summary>The item's icon.</summary>
+        public System.Drawing.Icon Icon { get; set; }
+
         public ButtonBarGroup Group { get; internal set; }
 
         public ButtonBar ButtonBar

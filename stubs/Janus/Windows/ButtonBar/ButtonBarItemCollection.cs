@@ -17,5 +17,10 @@ namespace Janus.Windows.ButtonBar
             item.Group = owner;
             base.InsertItem(index, item);
         }
+
+        public void AddRange(ButtonBarItem[] items)
+        {
+            foreach (ButtonBarItem item in items) Add(item);
+        }
     }
 }

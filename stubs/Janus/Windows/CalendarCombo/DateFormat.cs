@@ -6,6 +6,8 @@ namespace Janus.Windows.CalendarCombo
         Short,
         Long,
         Time,
+        /// <summary>The time alone (shown as Time).</summary>
+        ShortTime = Time,
         CustomFormat,
         /// <summary>The same as CustomFormat (both names are in use).</summary>
         Custom = CustomFormat

@@ -7,5 +7,11 @@ namespace Janus.Windows.CalendarCombo
         public string Name { get; set; }
 
         public VisualStyle VisualStyle { get; set; }
+
+        /// <summary>The first month the drop-down shows.</summary>
+        public System.DateTime FirstMonth { get; set; }
+
+        /// <summary>Whether the drop-down is showing.</summary>
+        public bool Visible { get; set; }
     }
 }

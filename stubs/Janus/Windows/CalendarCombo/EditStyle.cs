@@ -5,6 +5,13 @@ namespace Janus.Windows.CalendarCombo
     public enum EditStyle
     {
         DropDown,
-        Control
+        Control,
+        SpinButton,
+        /// <summary>Up and down buttons that step the value (the same as SpinButton).</summary>
+        UpDown = SpinButton,
+        /// <summary>Up and down buttons shown only while the control has the focus.</summary>
+        SpinBoxShowFocus,
+        /// <summary>The drop-down calendar drawn in the Office 2007 look.</summary>
+        Office2007
     }
 }

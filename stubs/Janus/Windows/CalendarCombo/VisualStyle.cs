@@ -7,6 +7,7 @@ namespace Janus.Windows.CalendarCombo
         Office2003,
         Office2007,
         Office2010,
-        VS2005
+        VS2005,
+        Office2000
     }
 }

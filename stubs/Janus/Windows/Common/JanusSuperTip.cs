@@ -27,8 +27,20 @@ namespace Janus.Windows.Common
         /// <summary>The tip's back colour when OfficeColorScheme is Custom.</summary>
         public System.Drawing.Color OfficeCustomColor { get; set; } = System.Drawing.SystemColors.Info;
 
+        public Office2007ColorScheme Office2007ColorScheme { get; set; }
+
+        /// <summary>The tip's back colour when Office2007ColorScheme is Custom.</summary>
+        public System.Drawing.Color Office2007CustomColor { get; set; } = System.Drawing.SystemColors.Info;
+
         private System.Windows.Forms.Form shown;
         private System.Windows.Forms.Timer hideTimer;
+
+        /// <summary>Shows the tip below the control, for AutoPopDelay milliseconds.</summary>
+        public void Show(SuperTipSettings settings, System.Windows.Forms.Control control)
+        {
+            if (control == null) return;
+            Show(settings, control.PointToScreen(new System.Drawing.Point(0, control.Height)), AutoPopDelay > 0 ? AutoPopDelay : 5000);
+        }
 
         /// <summary>Shows the tip (header, text, footer) at a screen point for duration milliseconds.</summary>
         public void Show(SuperTipSettings settings, System.Drawing.Point location, int duration)
@@ -44,7 +56,7 @@ namespace Janus.Windows.Common
                 ShowInTaskbar = false,
                 StartPosition = System.Windows.Forms.FormStartPosition.Manual,
                 Location = location,
-                BackColor = OfficeColorScheme == OfficeColorScheme.Custom ? OfficeCustomColor : System.Drawing.SystemColors.Info,
+                BackColor = OfficeColorScheme == OfficeColorScheme.Custom ? OfficeCustomColor : Office2007ColorScheme == Office2007ColorScheme.Custom ? Office2007CustomColor : System.Drawing.SystemColors.Info,
                 AutoSize = true,
                 AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
             };
@@ -52,7 +64,7 @@ namespace Janus.Windows.Common
             {
                 Text = text,
                 AutoSize = true,
-                MaximumSize = settings.WordWrap ? new System.Drawing.Size(300, 0) : System.Drawing.Size.Empty,
+                MaximumSize = settings.WordWrap ? new System.Drawing.Size(BodyWidth > 0 ? BodyWidth : 300, 0) : System.Drawing.Size.Empty,
                 Padding = new System.Windows.Forms.Padding(4)
             };
             if (Font != null) label.Font = Font;
@@ -63,6 +75,15 @@ namespace Janus.Windows.Common
             hideTimer.Tick += (s, e) => Hide();
             hideTimer.Start();
         }
+
+        /// <summary>The width a wrapped tip's text takes (0: 300 pixels).</summary>
+        public int BodyWidth { get; set; }
+
+        /// <summary>Milliseconds before a tip shows, as set.</summary>
+        public int InitialDelay { get; set; } = 500;
+
+        /// <summary>Takes the tip shown away (as Hide).</summary>
+        public void HideActiveToolTip() { Hide(); }
 
         /// <summary>Takes a shown tip away.</summary>
         public void Hide()

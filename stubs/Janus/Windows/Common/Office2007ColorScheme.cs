@@ -6,6 +6,8 @@ namespace Janus.Windows.Common
         Default,
         Black,
         Silver,
-        Blue
+        Blue,
+        /// <summary>The control's Office2007CustomColor.</summary>
+        Custom
     }
 }

@@ -4,6 +4,8 @@ namespace Janus.Windows.Common
     public enum ToolTipStyle
     {
         Standard,
-        Balloon
+        Balloon,
+        Office2003,
+        NotificationWithSubtitle
     }
 }

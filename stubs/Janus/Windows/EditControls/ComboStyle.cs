@@ -4,6 +4,8 @@ namespace Janus.Windows.EditControls
     public enum ComboStyle
     {
         Combo,
-        DropDownList
+        DropDownList,
+        /// <summary>A drop-down list whose text can be typed in.</summary>
+        DropDown
     }
 }

@@ -5,7 +5,22 @@ namespace Janus.Windows.EditControls
     {
 
         public ButtonStyle ButtonStyle { get; set; }
+
+        /// <summary>Where the image sits across the button, as set.</summary>
+        public ImageHorizontalAlignment ImageHorizontalAlignment { get; set; }
+
+        /// <summary>Where the image sits up and down the button, as set.</summary>
+        public ImageVerticalAlignment ImageVerticalAlignment { get; set; }
+
+        /// <summary>Where the text sits up and down the button, as set.</summary>
+        public TextAlignment TextVerticalAlignment { get; set; }
+
+        /// <summary>The size the button's image is drawn at, as set.</summary>
+        public System.Drawing.Size ImageSize { get; set; }
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+
+        /// <summary>The base colour of the Custom Office scheme.</summary>
+        public System.Drawing.Color OfficeCustomColor { get; set; }
 
         public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
     }

@@ -29,6 +29,7 @@ namespace Janus.Windows.EditControls
         public System.Drawing.Size ColorItemSize { get; set; }
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
         public System.Drawing.Color OfficeCustomColor { get; set; }
+        public bool ShowMoreColorsButton { get; set; } = true;
         public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
     }
 }

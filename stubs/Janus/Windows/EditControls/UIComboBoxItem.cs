@@ -3,10 +3,29 @@ namespace Janus.Windows.EditControls
 {
     public class UIComboBoxItem
     {
+        public UIComboBoxItem()
+        {
+        }
+
         public UIComboBoxItem(object value)
         {
             Value = value;
         }
+
+        /// <summary>An item showing the text for the value.</summary>
+        public UIComboBoxItem(string text, object value)
+        {
+            Text = text;
+            Value = value;
+        }
+
+        private readonly Janus.Windows.UI.FormatStyle formatStyle = new Janus.Windows.UI.FormatStyle();
+
+        /// <summary>How the item is drawn in the list.</summary>
+        public Janus.Windows.UI.FormatStyle FormatStyle { get { return formatStyle; } }
+
+        /// <summary>True when the item is a separator line, not a choice.</summary>
+        public bool IsSeparator { get; set; }
 
         public object Value { get; set; }
 

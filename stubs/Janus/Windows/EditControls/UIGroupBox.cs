@@ -3,5 +3,7 @@ namespace Janus.Windows.EditControls
 {
     public class UIGroupBox : System.Windows.Forms.GroupBox
     {
+        /// <summary>The look of the group box's frame.</summary>
+        public Janus.Windows.UI.Dock.PanelVisualStyle VisualStyle { get; set; }
     }
 }

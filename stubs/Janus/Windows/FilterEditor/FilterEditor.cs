@@ -17,6 +17,21 @@ namespace Janus.Windows.FilterEditor
             set { builtInTextsData = value ?? ""; }
         }
 
+        private object filterCondition;
+
+        /// <summary>The condition the editor shows (a GridEXFilterCondition for a grid; null for none); setting it
+        /// raises FilterConditionChanged.</summary>
+        public object FilterCondition
+        {
+            get { return filterCondition; }
+            set { filterCondition = value; if (FilterConditionChanged != null) FilterConditionChanged(this, System.EventArgs.Empty); }
+        }
+
+        private readonly System.Collections.Generic.Dictionary<BuiltInText, string> builtInTextList = new System.Collections.Generic.Dictionary<BuiltInText, string>();
+
+        /// <summary>The texts the editor shows for its operators, by operator (set ones replace the built-in wording).</summary>
+        public System.Collections.Generic.Dictionary<BuiltInText, string> BuiltInTextList { get { return builtInTextList; } }
+
         // Settings kept as set.
         public bool AllowFilterByFieldValue { get; set; }
         public bool AllowNegateRootCondition { get; set; }

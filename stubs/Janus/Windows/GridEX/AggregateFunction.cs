@@ -13,6 +13,8 @@ namespace Janus.Windows.GridEX
         Sum,
         Total,
         ValueCount,
-        WeightedAverage
+        WeightedAverage,
+        /// <summary>The standard deviation of the values.</summary>
+        StdDeviation
     }
 }

@@ -7,6 +7,7 @@ namespace Janus.Windows.GridEX
         Horizontal,
         Vertical,
         DiagonalForward,
-        DiagonalBackward
+        DiagonalBackward,
+        ForwardDiagonal
     }
 }

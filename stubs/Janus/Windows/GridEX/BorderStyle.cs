@@ -16,6 +16,8 @@ namespace Janus.Windows.GridEX
         public static readonly BorderStyle None = new BorderStyle(0);
         public static readonly BorderStyle Flat = new BorderStyle(1);
         public static readonly BorderStyle Sunken = new BorderStyle(2);
+        /// <summary>A single line (as Flat).</summary>
+        public static readonly BorderStyle FixedSingle = new BorderStyle(1);
 
         public static implicit operator System.Windows.Forms.BorderStyle(BorderStyle style)
         {

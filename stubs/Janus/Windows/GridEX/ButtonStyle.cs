@@ -11,6 +11,8 @@ namespace Janus.Windows.GridEX
         ConditionOperatorDropDown,
         AutoEdit,
         Default,
+        ContextMenu,
+        ImageAndText,
         EllipsisButton = Ellipsis
     }
 }

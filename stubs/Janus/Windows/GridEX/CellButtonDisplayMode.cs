@@ -6,7 +6,11 @@ namespace Janus.Windows.GridEX
         Always,
         CurrentCell,
         DisplayWhenSelected,
+        /// <summary>The button shows in the cells whose button the code sets.</summary>
+        ShowWhenSpecified,
         /// <summary>The button shows in the current cell only (CurrentCell).</summary>
-        ShowOnlyWhenCurrent = CurrentCell
+        ShowOnlyWhenCurrent = CurrentCell,
+        /// <summary>The button shows in the cell under the mouse.</summary>
+        OnHover = 100
     }
 }

@@ -11,6 +11,8 @@ namespace Janus.Windows.GridEX
         NoEdit,
         Normal,
         Static,
-        Text
+        Text,
+        DropDownList,
+        RowIndicator
     }
 }

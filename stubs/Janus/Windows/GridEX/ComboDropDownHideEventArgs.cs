@@ -3,5 +3,7 @@ namespace Janus.Windows.GridEX
 {
     public class ComboDropDownHideEventArgs : System.EventArgs
     {
+        /// <summary>True when the drop-down closed because a value was picked.</summary>
+        public bool ValueSelected { get; internal set; }
     }
 }

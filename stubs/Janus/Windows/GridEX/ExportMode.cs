@@ -3,6 +3,7 @@ namespace Janus.Windows.GridEX
 {
     public enum ExportMode
     {
-        AllRows
+        AllRows,
+        SelectedRows
     }
 }

@@ -25,6 +25,7 @@ namespace Janus.Windows.GridEX
         FilterRowStringConditionIsNotEqualToText,
         FilterRowStringConditionStartsWithText,
         FilterRowHelpText,
-        InEditModeHint
+        InEditModeHint,
+        FilterRowValueSelectorEmptyText
     }
 }

@@ -98,6 +98,20 @@ namespace Janus.Windows.GridEX
         private TypeCode? dataTypeCode;
 
         public TextAlignment TextAlignment { get; set; } = TextAlignment.Near;
+
+        /// <summary>In a column set: the column's first row of cells and how many rows and columns it spans.</summary>
+        public int ColumnSetRow { get; set; }
+
+        /// <summary>How the column formats its values, and which of its parts the code draws itself.</summary>
+        public FormatMode FormatMode { get; set; }
+        public ColumnOwnerDrawnMode OwnerDrawnMode { get; set; }
+        public int RowSpan { get; set; } = 1;
+        public int ColSpan { get; set; } = 1;
+
+        /// <summary>The styles of the column's header and of its group rows.</summary>
+        public GridEXFormatStyle HeaderStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle GroupRowStyle { get; } = new GridEXFormatStyle();
+        public TextAlignment HeaderAlignment { get; set; } = TextAlignment.Near;
         /// <summary>The values a check-box column stores for checked and unchecked.</summary>
         public object CheckBoxTrueValue { get; set; } = true;
         public object CheckBoxFalseValue { get; set; } = false;
@@ -121,6 +135,18 @@ namespace Janus.Windows.GridEX
                     foreach (GridEXSortKey key in Table.SortKeys)
                         if (key.Column == this) return key.SortOrder;
                 return SortOrder.Ascending;
+            }
+        }
+
+        /// <summary>The column's sort key in its table, or null when it has none.</summary>
+        public GridEXSortKey SortKey
+        {
+            get
+            {
+                if (Table != null)
+                    foreach (GridEXSortKey key in Table.SortKeys)
+                        if (key.Column == this) return key;
+                return null;
             }
         }
 

@@ -1,7 +1,8 @@
-// Stands in for Janus.Windows.GridEX.GridEXFieldChooserControl (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.GridEX.GridEXFieldChooserControl: the list of a grid's hidden columns, as a
+// list box.
 namespace Janus.Windows.GridEX
 {
-    public class GridEXFieldChooserControl
+    public class GridEXFieldChooserControl : System.Windows.Forms.ListBox
     {
     }
 }

@@ -27,6 +27,9 @@ namespace Janus.Windows.GridEX
         public object Value1 { get; set; }
         public object Value2 { get; set; }
 
+        /// <summary>A filter condition a row must meet instead of Column/ConditionOperator/Value1 (null for none).</summary>
+        public GridEXFilterCondition FilterCondition { get; set; }
+
         /// <summary>Whether cells this condition formats may merge with their neighbours.</summary>
         public bool AllowMerge { get; set; }
         public bool Enabled { get; set; } = true;

@@ -9,5 +9,16 @@ namespace Janus.Windows.GridEX
         public GridEXColumn Column { get; set; }
 
         public SortOrder SortOrder { get; set; }
+
+        /// <summary>The text before the group value in a group row (the column's caption where none is set).</summary>
+        public string HeaderCaption
+        {
+            get { return headerCaption ?? (Column == null ? "" : Column.Caption); }
+            set { headerCaption = value; }
+        }
+        private string headerCaption;
+
+        /// <summary>The group's level among its table's groups (0 the outermost), -1 for none.</summary>
+        public int Index { get { return Table == null ? -1 : Table.Groups.IndexOf(this); } }
     }
 }

@@ -23,6 +23,13 @@ namespace Janus.Windows.GridEX
             set { isChecked = value; if (Grid != null && RowIndex >= 0) Grid.CheckRow(RowIndex, value); }
         }
 
+        /// <summary>The row's selector check box as a state (IsChecked).</summary>
+        public RowCheckState CheckState
+        {
+            get { return IsChecked ? RowCheckState.Checked : RowCheckState.Unchecked; }
+            set { IsChecked = value == RowCheckState.Checked; }
+        }
+
         private GridEXFormatStyle rowStyle;
 
         /// <summary>The row's own colours and font; null until a handler gives one.</summary>
@@ -35,24 +42,44 @@ namespace Janus.Windows.GridEX
 
         internal GridEX Grid { get; set; }
 
+        /// <summary>The grid and table the row belongs to (the stand-in's rows are those of the root table).</summary>
+        public GridEX GridEX { get { return Grid; } }
+        public GridEXTable Table { get { return Grid == null ? null : Grid.RootTable; } }
+
+        /// <summary>The group of a group row; null for a record (the stand-in shows records only).</summary>
+        public GridEXGroup Group { get; internal set; }
+
+        /// <summary>Whether the row is among the grid's selected rows.</summary>
+        public bool Selected
+        {
+            get { return Grid != null && RowIndex >= 0 && RowIndex < Grid.Rows.Count && Grid.Rows[RowIndex].Selected; }
+        }
+
+        /// <summary>The row's preview text and whether it shows.</summary>
+        public bool PreviewRowVisible { get; set; }
+        public string PreviewRowText { get; set; }
+
         /// <summary>The row's cells, one per column of the grid's root table, with the values of its data item.</summary>
-        public GridEXCell[] Cells
+        public GridEXCellCollection Cells
         {
             get
             {
-                System.Collections.Generic.List<GridEXCell> cells = new System.Collections.Generic.List<GridEXCell>();
+                GridEXCellCollection cells = new GridEXCellCollection();
                 if (Grid == null || Grid.RootTable == null || DataRow == null)
-                    return cells.ToArray();
+                    return cells;
                 System.ComponentModel.PropertyDescriptorCollection props = System.ComponentModel.TypeDescriptor.GetProperties(DataRow);
                 foreach (GridEXColumn column in Grid.RootTable.Columns)
                 {
                     GridEXCell cell = new GridEXCell();
                     cell.Column = column;
+                    cell.Row = this;
                     System.ComponentModel.PropertyDescriptor prop = props[column.DataMember ?? column.Key];
                     cell.Value = prop == null ? null : prop.GetValue(DataRow);
+                    cell.Property = prop;
+                    cell.Component = DataRow;
                     cells.Add(cell);
                 }
-                return cells.ToArray();
+                return cells;
             }
         }
 

@@ -19,5 +19,8 @@ namespace Janus.Windows.GridEX
         public GridEXColumn Column { get; set; }
 
         public SortOrder SortOrder { get; set; }
+
+        /// <summary>The key's position among its table's sort keys (-1 when it is in none).</summary>
+        public int Index { get { return Table == null || Table.SortKeys == null ? -1 : Table.SortKeys.IndexOf(this); } }
     }
 }

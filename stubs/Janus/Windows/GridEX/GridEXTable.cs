@@ -33,8 +33,14 @@ namespace Janus.Windows.GridEX
         /// <summary>The keys the table's rows are sorted by, first key first.</summary>
         public GridEXSortKeyCollection SortKeys
         {
-            get { return sortKeys; }
+            get { sortKeys.Table = this; return sortKeys; }
         }
+
+        /// <summary>The grid lines of the table's rows (Default: the grid's).</summary>
+        public GridLines GridLines { get; set; } = GridLines.Default;
+
+        /// <summary>The colour of the table's grid lines.</summary>
+        public System.Drawing.Color GridLineColor { get; set; } = System.Drawing.Color.Empty;
 
         private GridEXFilterCondition filterCondition;
 
@@ -69,6 +75,14 @@ namespace Janus.Windows.GridEX
         {
             get { return childTables; }
         }
+
+        /// <summary>Whether the table's cells can be edited (the grid's AllowEdit, where the table is shown).</summary>
+        public InheritableBoolean AllowEdit
+        {
+            get { return allowEdit; }
+            set { allowEdit = value; if (gridEX != null && value != InheritableBoolean.Default) gridEX.AllowEdit = value; }
+        }
+        private InheritableBoolean allowEdit = InheritableBoolean.Default;
 
         public GridEX GridEX
         {
@@ -146,6 +160,14 @@ namespace Janus.Windows.GridEX
         }
 
         public InheritableBoolean ColumnHeaders { get; set; }
+
+        /// <summary>The height of the table's rows; the grid shows its rows this high.</summary>
+        public int RowHeight
+        {
+            get { return rowHeight; }
+            set { rowHeight = value; if (GridEX != null && value > 0) GridEX.RowTemplate.Height = value; }
+        }
+        private int rowHeight;
         public InheritableBoolean RepeatHeaders { get; set; }
 
         /// <summary>The list of the data source (relation) the table shows.</summary>
@@ -158,6 +180,22 @@ namespace Janus.Windows.GridEX
         }
 
         public string Caption { get; set; }
+
+        /// <summary>Plain columns or column sets, the sets and how many rows of cells each has.</summary>
+        public CellLayoutMode CellLayoutMode { get; set; }
+        public GridEXColumnSetCollection ColumnSets { get; } = new GridEXColumnSetCollection();
+        public int ColumnSetRowCount { get; set; } = 1;
+
+        /// <summary>The styles of the table's headers and group rows.</summary>
+        public GridEXFormatStyle HeaderFormatStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle GroupRowFormatStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle RowFormatStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle PreviewRowFormatStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle TotalRowFormatStyle { get; } = new GridEXFormatStyle();
+        public GridEXFormatStyle GroupTotalRowFormatStyle { get; } = new GridEXFormatStyle();
+
+        /// <summary>Any object the code keeps with the table.</summary>
+        public object Tag { get; set; }
 
         /// <summary>The text lines of the column headers.</summary>
         public int HeaderLines { get; set; } = 1;

@@ -10,7 +10,15 @@ namespace Janus.Windows.GridEX
             Text = text;
         }
 
+        /// <summary>An item shown by the image of the grid's image list with this key (and its text).</summary>
+        public GridEXValueListItem(object value, string text, string imageKey) : this(value, text)
+        {
+            ImageKey = imageKey;
+        }
+
         public object Value { get; set; }
+
+        public string ImageKey { get; set; }
 
         public string Text { get; set; }
 

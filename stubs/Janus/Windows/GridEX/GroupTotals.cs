@@ -8,6 +8,11 @@ namespace Janus.Windows.GridEX
         Always,
         ExpandedGroup,
         /// <summary>Totals shown for expanded groups (the code's name for ExpandedGroup).</summary>
-        EnabledGroupExpanded = ExpandedGroup
+        EnabledGroupExpanded = ExpandedGroup,
+        /// <summary>The names another version's code uses.</summary>
+        VisibleAlways = Always,
+        Hide = Never,
+        VisibleExpanded = ExpandedGroup,
+        Automatic = 4
     }
 }

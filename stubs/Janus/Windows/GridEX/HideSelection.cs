@@ -6,6 +6,14 @@ namespace Janus.Windows.GridEX
         Highlight,
         HighlightInactive,
         Hide,
-        InactiveHighlight
+        InactiveHighlight,
+        /// <summary>The selection keeps its colours without focus.</summary>
+        False,
+        /// <summary>The selection is hidden while a cell editor is open.</summary>
+        ActiveEditor,
+        /// <summary>The selection is hidden while the grid has no focus.</summary>
+        WithoutFocus,
+        /// <summary>The selection is hidden while the grid has no focus.</summary>
+        HideUnfocused
     }
 }

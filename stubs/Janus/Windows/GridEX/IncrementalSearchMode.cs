@@ -11,6 +11,14 @@ namespace Janus.Windows.GridEX
         AllCharacters,
         EveryCharacter,
         StartsWithPattern,
-        Contains
+        Contains,
+        BeginWith,
+        StartsWith,
+        StartsWithFirstColumn,
+        CurrentColumnOnly,
+        /// <summary>Searches all the columns.</summary>
+        All,
+        /// <summary>The first row whose text starts with what was typed, or else the nearest.</summary>
+        StartsWithBestFit
     }
 }

@@ -8,6 +8,7 @@ namespace Janus.Windows.GridEX
         Black,
         Custom,
         System,
-        Gray
+        Gray,
+        SilverGreen
     }
 }

@@ -5,6 +5,9 @@ namespace Janus.Windows.GridEX
     {
         Center,
         Far,
-        Near
+        Near,
+        Default,
+        Empty,
+        General
     }
 }

@@ -14,8 +14,16 @@ namespace Janus.Windows.GridEX
         HeaderGroupByBox = 64,
         ScrollBarColumns = 128,
         ScrollBars = 256,
+        Control = 512,
+        GroupByVisualHint = 1024,
+        EditControls = 2048,
+        CardCaption = 4096,
+        GroupRows = 8192,
+        ButtonControls = 16384,
+        TreeGliphs = 32768,
         /// <summary>The column headers (Headers).</summary>
         ColumnHeaders = Headers,
         All = Headers | FilterBar | GroupByBox | ControlBorder | ControlBorders | GridLinesColumns | HeaderGroupByBox | ScrollBarColumns | ScrollBars
+            | Control | GroupByVisualHint | EditControls | CardCaption | GroupRows | ButtonControls | TreeGliphs
     }
 }

@@ -5,6 +5,7 @@ namespace Janus.Windows.GridEX
     {
         Empty,
         True,
-        False
+        False,
+        NotSet
     }
 }

@@ -27,6 +27,8 @@ namespace Janus.Windows.Ribbon
             get { return commands; }
         }
 
+        public string Name { get; set; }
+
         public VisualStyle VisualStyle { get; set; }
 
         public Office2007ColorScheme Office2007ColorScheme { get; set; }

@@ -20,6 +20,14 @@ namespace Janus.Windows.Ribbon
 
         internal event EventHandler LayoutComplete;
 
+        private readonly Janus.Windows.Common.JanusSuperTip superTipComponent = new Janus.Windows.Common.JanusSuperTip();
+
+        /// <summary>The component that shows the commands' super tips.</summary>
+        public Janus.Windows.Common.JanusSuperTip SuperTipComponent
+        {
+            get { return superTipComponent; }
+        }
+
         public RibbonStatusBar()
         {
             commands = new RibbonItemCollection<CommandBase>(this);

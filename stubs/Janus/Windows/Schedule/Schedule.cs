@@ -8,7 +8,7 @@ namespace Janus.Windows.Schedule
 {
     public class Schedule : Control
     {
-        private readonly List<string> fields = new List<string>();
+        private readonly ScheduleFieldCollection fields = new ScheduleFieldCollection();
 
         public object DataSource { get; set; }
 
@@ -86,16 +86,154 @@ namespace Janus.Windows.Schedule
             get { return appointments; }
         }
 
-        /// <summary>The appointments on the date (those that start on it, or span it), earliest first.</summary>
+        private readonly ScheduleAppointmentCollection selectedAppointments = new ScheduleAppointmentCollection();
+
+        /// <summary>The appointments the user has selected (Add to select one; SelectedAppointmentsChanged tells of changes made by the control).</summary>
+        public ScheduleAppointmentCollection SelectedAppointments
+        {
+            get { return selectedAppointments; }
+        }
+
+        /// <summary>The appointments on the date (those that start on it, or span it) that meet the FilterCondition, earliest first.</summary>
         public ScheduleAppointment[] GetAppointmentsFromDate(System.DateTime date)
         {
             System.Collections.Generic.List<ScheduleAppointment> found = new System.Collections.Generic.List<ScheduleAppointment>();
             foreach (ScheduleAppointment a in appointments)
-                if (a.StartTime.Date <= date.Date && (a.EndTime > a.StartTime ? a.EndTime : a.StartTime).Date >= date.Date)
+                if (a.StartTime.Date <= date.Date && (a.EndTime > a.StartTime ? a.EndTime : a.StartTime).Date >= date.Date
+                    && (FilterCondition == null || FilterCondition.Matches(a)))
                     found.Add(a);
             found.Sort(delegate (ScheduleAppointment x, ScheduleAppointment y) { return x.StartTime.CompareTo(y.StartTime); });
             return found.ToArray();
         }
+
+        private readonly ScheduleFormatConditionCollection formatConditions = new ScheduleFormatConditionCollection();
+
+        /// <summary>The formats appointments meeting conditions take, first first.</summary>
+        public ScheduleFormatConditionCollection FormatConditions { get { return formatConditions; } }
+
+        /// <summary>The condition the appointments shown must meet (null: all are shown).</summary>
+        public ScheduleFilterCondition FilterCondition { get; set; }
+
+        /// <summary>The filter in force: the FilterCondition set (null for none).</summary>
+        public ScheduleFilterCondition FilterConditionApplied { get { return FilterCondition; } }
+
+        /// <summary>The format of the first of the FormatConditions the appointment meets; null where it meets none.</summary>
+        public ScheduleFormatStyle GetFormatStyle(ScheduleAppointment appointment)
+        {
+            foreach (ScheduleFormatCondition c in formatConditions)
+                if (c.Matches(appointment)) return c.FormatStyle;
+            return null;
+        }
+
+        // The colours and fonts of the schedule's areas, kept as set.
+        public ScheduleFormatStyle AppointmentsFormatStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle SelectedFormatStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle MonthDaysFormatStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle AlternatingMonthDaysFormatStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle HourBackgroundStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle WorkingHourBackgroundStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle WeekDaysBackgroundStyle { get; } = new ScheduleFormatStyle();
+        public ScheduleFormatStyle AllDayAreaBackgroundStyle { get; } = new ScheduleFormatStyle();
+
+        private readonly ScheduleAppointmentOwnerCollection owners = new ScheduleAppointmentOwnerCollection();
+
+        /// <summary>The owners (columns) of a multi-owner schedule.</summary>
+        public ScheduleAppointmentOwnerCollection Owners { get { return owners; } }
+
+        /// <summary>Whether the schedule shows a column per owner.</summary>
+        public bool MultiOwner { get; set; }
+
+        /// <summary>The field of the appointments that holds their owner's value.</summary>
+        public string OwnerMember { get; set; } = "";
+
+        private ScheduleAppointmentOwner currentOwner;
+
+        /// <summary>The owner whose column is current; setting it raises CurrentOwnerChanged.</summary>
+        public ScheduleAppointmentOwner CurrentOwner
+        {
+            get { return currentOwner; }
+            set
+            {
+                if (currentOwner == value) return;
+                currentOwner = value;
+                if (CurrentOwnerChanged != null) CurrentOwnerChanged(this, System.EventArgs.Empty);
+            }
+        }
+
+        private DateRange selectedDays;
+
+        /// <summary>The days selected (the first date shown until others are set); setting it raises SelectedDaysChanged.</summary>
+        public DateRange SelectedDays
+        {
+            get { return selectedDays ?? new DateRange(Date, Date); }
+            set
+            {
+                selectedDays = value;
+                if (SelectedDaysChanged != null) SelectedDaysChanged(this, System.EventArgs.Empty);
+            }
+        }
+
+        /// <summary>The first and last dates shown.</summary>
+        public DateRange DateRange
+        {
+            get { return new DateRange(dates.Count == 0 ? Date : dates[0], dates.Count == 0 ? Date : dates[dates.Count - 1]); }
+        }
+
+        private readonly System.Collections.Generic.Dictionary<System.DateTime, System.Drawing.Color> dateBackColors = new System.Collections.Generic.Dictionary<System.DateTime, System.Drawing.Color>();
+
+        /// <summary>Gives a date its own background colour (Color.Empty: the schedule's).</summary>
+        public void SetDateBackColor(System.DateTime date, System.Drawing.Color color)
+        {
+            if (color.IsEmpty) dateBackColors.Remove(date.Date); else dateBackColors[date.Date] = color;
+            Invalidate();
+        }
+
+        /// <summary>The areas a DrawScheduleArea handler draws.</summary>
+        public OwnerDrawnArea OwnerDrawnArea { get; set; }
+
+        // The day view's settings, kept as set.
+        public Interval Interval { get; set; } = Interval.ThirtyMinutes;
+        public int RowHeight { get; set; } = 20;
+        public System.Drawing.Font DayFont { get; set; }
+        public System.Drawing.Font MonthFont { get; set; }
+        public int DayStartHour { get; set; } = 8;
+        public int DayEndHour { get; set; } = 17;
+        public System.TimeSpan WorkStartTime { get; set; } = System.TimeSpan.FromHours(8);
+        public System.TimeSpan WorkEndTime { get; set; } = System.TimeSpan.FromHours(17);
+        public System.TimeSpan FirstVisibleTime { get; set; } = System.TimeSpan.FromHours(8);
+        public TimeFormat TimeFormat { get; set; }
+        public ClockStyle ClockStyle { get; set; }
+        public bool ShowTimeAsClocks { get; set; }
+        public bool ShowAllDayArea { get; set; } = true;
+        public int MaxAllDayRows { get; set; }
+        public bool ShowToolTips { get; set; } = true;
+        public TriState HighlightCurrentTime { get; set; }
+        public VisualStyle VisualStyle { get; set; }
+        public HideSelection HideSelection { get; set; }
+        public new BorderStyle BorderStyle { get; set; }
+        public AddNewMode AddNewMode { get; set; }
+        public bool AllowEdit { get; set; } = true;
+        public bool AllowDelete { get; set; } = true;
+        public bool AllowDayResize { get; set; } = true;
+        public bool MultiSelect { get; set; } = true;
+        public System.Windows.Forms.ImageList ImageList { get; set; }
+        public System.Drawing.StringAlignment AllDayEventsAlignment { get; set; }
+        public bool DayNavigationButtons { get; set; }
+        public System.Drawing.Color GridLineColor { get; set; } = System.Drawing.Color.Empty;
+        public Appearance HeaderAppearance { get; set; }
+        public OfficeColorScheme OfficeColorScheme { get; set; }
+        public System.Drawing.Color OfficeCustomColor { get; set; } = System.Drawing.Color.Empty;
+        public OfficeScrollBarStyle OfficeScrollBarStyle { get; set; }
+        public TriState ShowAllDayAreaScrollBar { get; set; }
+        public bool ShowFindAppointmentButtons { get; set; }
+        public bool ShowMinutesInTimeNavigator { get; set; }
+        public TimeHintOnAppointments ShowTimeHintOnAppointments { get; set; }
+        public TriState ShowWeekHeaders { get; set; }
+        public VerticalScrollBar VerticalScrollBar { get; set; }
+        public TriState ViewNavigationMode { get; set; }
+
+        /// <summary>The first hour row shown at the top of the day view (a row per half hour).</summary>
+        public int VerticalScrollPosition { get; set; }
 
         /// <summary>The number of weeks of dates shown.</summary>
         public int Weeks
@@ -109,7 +247,7 @@ namespace Janus.Windows.Schedule
             get { return dates; }
         }
 
-        public List<string> Fields
+        public ScheduleFieldCollection Fields
         {
             get { return fields; }
         }
@@ -120,7 +258,7 @@ namespace Janus.Windows.Schedule
             fields.Clear();
             if (DataSource != null)
                 foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(DataSource, DataMember, null))
-                    fields.Add(p.Name);
+                    fields.Add(new ScheduleField(p.Name));
         }
     }
 }

@@ -15,6 +15,9 @@ namespace Janus.Windows.Schedule
 
         public bool AllDayEvent { get; set; }
 
+        /// <summary>The object the appointment stands for (an activity, a contact of a date event).</summary>
+        public object Tag { get; set; }
+
         /// <summary>The value of a field of the appointment's record; null for one it has not.</summary>
         public object GetValue(string field)
         {
@@ -22,9 +25,30 @@ namespace Janus.Windows.Schedule
             return values.TryGetValue(field, out value) ? value : null;
         }
 
-        internal void SetValue(string field, object value)
+        /// <summary>Sets the value of a field of the appointment's record.</summary>
+        public void SetValue(string field, object value)
         {
             values[field] = value;
         }
+
+        /// <summary>The owner (of a multi-owner schedule) the appointment belongs to: its owner's value.</summary>
+        public object Owner { get; set; }
+
+        /// <summary>The time from start to end.</summary>
+        public System.TimeSpan Duration
+        {
+            get { return EndTime - StartTime; }
+            set { EndTime = StartTime + value; }
+        }
+
+        public string Key { get; set; }
+
+        /// <summary>Whether the appointment shows, as set.</summary>
+        public bool Visible { get; set; } = true;
+
+        /// <summary>The appointment's own format (its colours), as set.</summary>
+        public ScheduleFormatStyle FormatStyle { get; } = new ScheduleFormatStyle();
+
+        public System.Drawing.Color BorderColor { get; set; } = System.Drawing.Color.Empty;
     }
 }

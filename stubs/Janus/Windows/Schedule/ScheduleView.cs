@@ -8,6 +8,9 @@ namespace Janus.Windows.Schedule
         WorkWeek,
         Week,
         Month,
-        MonthView = Month
+        MonthView = Month,
+        DayView = Day,
+        WeekView = Week,
+        WorkWeekView = WorkWeek
     }
 }

@@ -1,7 +1,8 @@
-// Stands in for Janus.Windows.TimeLine.TimeLineFormatConditionCollection (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.TimeLine.TimeLineFormatConditionCollection (outside code that can't be had): the
+// format conditions of a timeline, in order.
 namespace Janus.Windows.TimeLine
 {
-    public class TimeLineFormatConditionCollection
+    public class TimeLineFormatConditionCollection : System.Collections.Generic.List<TimeLineFormatCondition>
     {
     }
 }

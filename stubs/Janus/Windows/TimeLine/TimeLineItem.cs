@@ -11,6 +11,13 @@ namespace Janus.Windows.TimeLine
         public string Comments { get; set; }
         public System.DateTime StartTime { get; set; }
         public System.DateTime EndTime { get; set; }
+
+        /// <summary>The time from start to end.</summary>
+        public System.TimeSpan Duration
+        {
+            get { return EndTime - StartTime; }
+            set { EndTime = StartTime + value; }
+        }
         public bool AllDayEvent { get; set; }
         public object Tag { get; set; }
 

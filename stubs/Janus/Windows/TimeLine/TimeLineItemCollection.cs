@@ -1,7 +1,8 @@
-// Stands in for Janus.Windows.TimeLine.TimeLineItemCollection (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.TimeLine.TimeLineItemCollection (outside code that can't be had): the items a
+// timeline holds.
 namespace Janus.Windows.TimeLine
 {
-    public class TimeLineItemCollection
+    public class TimeLineItemCollection : System.Collections.Generic.List<TimeLineItem>
     {
     }
 }

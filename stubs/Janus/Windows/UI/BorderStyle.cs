@@ -10,6 +10,7 @@ namespace Janus.Windows.UI
         Raised,
         RaisedLight3D,
         SunkenLight3D,
-        Solid
+        Solid,
+        FixedSingle
     }
 }

@@ -10,6 +10,7 @@ namespace Janus.Windows.UI
         Gray,
         Office2007,
         White,
-        System
+        System,
+        Default
     }
 }

@@ -73,7 +73,13 @@ namespace Gallanex.AI.Common
             LST_COMPANY = 18,
             LST_GROUP = 19,
             LST_OPPORTUNITY = 20,
-            TBL_CUSTOMPARENT = 21
+            TBL_CUSTOMPARENT = 21,
+            // The names HelpersMath gives the host record's table: the same tables.
+            Contact = TBL_CONTACT,
+            Company = TBL_COMPANY,
+            Group = TBL_GROUP,
+            Opportunity = TBL_OPPORTUNITY,
+            CustomTable = TBL_CUSTOM
         }
 
         /// <summary>

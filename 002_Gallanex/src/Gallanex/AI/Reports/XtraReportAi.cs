@@ -25,7 +25,6 @@ using Gallanex.Security;
 using DevExpress.XtraReports.UI;
 using DevExpress.Data.NetCompatibility.Extensions;
 using Gallanex.Config;
-using static Gallanex.AI.managers.ReportHelperManager;
 using Act.Shared;
 
 namespace Gallanex.AI.Reports

@@ -15,6 +15,7 @@ using Gallanex.Common.Utilities;
 using Gallanex.Common.Toolkit;
 using Gallanex.UI.Designer.Components;
 using Janus.Windows.UI.Tab;
+using FindControls = Gallanex.Common.Utilities.Computer;
 
 
 namespace Gallanex.UI.Designer
@@ -341,7 +342,7 @@ namespace Gallanex.UI.Designer
                         { }
                         if (type.FullName == "Janus.Windows.UI.Tab.UITabPage")
                         {
-                            ((UITab)((Gallanex.Common.Classes.CustomControls.TabControlGallanex)((Control)instance).Parent)).TabPages.Add((UITabPage)(Control)instance);
+                            ((UITab)((Control)instance).Parent).TabPages.Add((UITabPage)(Control)instance);
                         }
                     }
                 }

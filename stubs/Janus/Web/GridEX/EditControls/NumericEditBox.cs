@@ -3,5 +3,10 @@ namespace Janus.Web.GridEX.EditControls
 {
     public class NumericEditBox : System.Windows.Forms.TextBox
     {
+        /// <summary>The kind of number the box holds.</summary>
+        public Janus.Web.GridEX.NumericEditValueType ValueType { get; set; }
+
+        /// <summary>The control's inline CSS style entries (name to value), as a web control's Style.</summary>
+        public System.Collections.Specialized.StringDictionary Style { get; } = new System.Collections.Specialized.StringDictionary();
     }
 }

@@ -1,7 +1,15 @@
-// Stands in for Janus.Windows.GridEX.EditControls.CheckedComboBox (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.GridEX.EditControls.CheckedComboBox: a combo box whose drop-down holds a
+// grid of check boxes; kept as the WinForms ComboBox with the layout and settings the code sets.
 namespace Janus.Windows.GridEX.EditControls
 {
-    public class CheckedComboBox
+    public class CheckedComboBox : System.Windows.Forms.ComboBox
     {
+        /// <summary>The layout of the drop-down's grid.</summary>
+        public Janus.Windows.GridEX.GridEXLayout DesignTimeLayout { get; set; }
+
+        public bool SaveSettings { get; set; }
+
+        /// <summary>The data member the checked values are read from.</summary>
+        public string ValuesDataMember { get; set; }
     }
 }

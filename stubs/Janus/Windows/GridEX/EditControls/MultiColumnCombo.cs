@@ -3,5 +3,7 @@ namespace Janus.Windows.GridEX.EditControls
 {
     public class MultiColumnCombo : System.Windows.Forms.ComboBox
     {
+        /// <summary>The layout of the drop-down's grid.</summary>
+        public Janus.Windows.GridEX.GridEXLayout DesignTimeLayout { get; set; }
     }
 }

@@ -16,9 +16,32 @@ namespace Janus.Windows.GridEX.EditControls
         }
 
         /// <summary>The number the text holds (0 when it holds none); setting it writes the text.</summary>
+        private readonly EditControlStyle controlStyle = new EditControlStyle();
+
+        /// <summary>How the box's buttons look.</summary>
+        public EditControlStyle ControlStyle { get { return controlStyle; } }
+
+        public Janus.Windows.GridEX.VisualStyle VisualStyle { get; set; }
+
+        /// <summary>The type Value hands the number out as (Decimal where not set).</summary>
+        public Janus.Windows.GridEX.NumericEditValueType ValueType { get; set; }
+
         public object Value
         {
-            get { decimal d; return decimal.TryParse(Text, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, out d) ? d : 0m; }
+            get
+            {
+                decimal d;
+                if (!decimal.TryParse(Text, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.CurrentCulture, out d)) d = 0m;
+                switch (ValueType)
+                {
+                    case Janus.Windows.GridEX.NumericEditValueType.Int16: return (short)System.Math.Round(d);
+                    case Janus.Windows.GridEX.NumericEditValueType.Int32: return (int)System.Math.Round(d);
+                    case Janus.Windows.GridEX.NumericEditValueType.Int64: return (long)System.Math.Round(d);
+                    case Janus.Windows.GridEX.NumericEditValueType.Double: return (double)d;
+                    case Janus.Windows.GridEX.NumericEditValueType.Single: return (float)d;
+                    default: return d;
+                }
+            }
             set { Text = value == null ? "" : DecimalDigits >= 0 && value is System.IConvertible && !(value is string) ? System.Math.Round(System.Convert.ToDecimal(value, System.Globalization.CultureInfo.CurrentCulture), DecimalDigits).ToString("F" + DecimalDigits, System.Globalization.CultureInfo.CurrentCulture) : System.Convert.ToString(value, System.Globalization.CultureInfo.CurrentCulture); }
         }
     }

@@ -4,6 +4,7 @@ namespace Janus.Windows.UI.CommandBars
     public enum CommandMergeType
     {
         Default,
-        Append
+        Append,
+        MergeItems
     }
 }

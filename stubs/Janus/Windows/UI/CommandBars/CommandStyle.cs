@@ -8,6 +8,7 @@ namespace Janus.Windows.UI.CommandBars
         ImageAndText,
         Text,
         TextImage,
-        TextOnly
+        TextOnly,
+        DropDown
     }
 }

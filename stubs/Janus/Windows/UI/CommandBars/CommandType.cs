@@ -12,6 +12,14 @@ namespace Janus.Windows.UI.CommandBars
         TextBoxCommand,
         DateTimePickerCommand,
         ComboBox,
-        ControlContainer
+        ControlContainer,
+        MenuSeparator,
+        CheckButton,
+        Combo,
+        Spin,
+        ColorPicker,
+        ColorCommand,
+        /// <summary>A text shown in the bar (a label).</summary>
+        Text
     }
 }

@@ -28,6 +28,7 @@ namespace Janus.Windows.UI.CommandBars
         public string Key { get; set; }
         public View View { get; set; }
         public CommandStyle CommandsStyle { get; set; }
+        public Janus.Windows.UI.Office2007ColorScheme Office2007ColorScheme { get; set; }
         public Janus.Windows.UI.InheritableBoolean AllowClose { get; set; }
         public Janus.Windows.UI.InheritableBoolean AllowCustomize { get; set; }
         public Janus.Windows.UI.InheritableBoolean LockCommandBar { get; set; }
@@ -67,13 +68,18 @@ namespace Janus.Windows.UI.CommandBars
         public void BeginInit() { SuspendLayout(); }
         public void EndInit() { ResumeLayout(); ShowCommands(); }
 
+        private static bool IsSeparator(CommandType type)
+        {
+            return type == CommandType.Separator || type == CommandType.MenuSeparator;
+        }
+
         private void ShowCommands()
         {
             Items.Clear();
             foreach (UICommand barCommand in commands)
             {
                 UICommand command = commandManager == null ? barCommand : commandManager.Resolve(barCommand);
-                if (barCommand.CommandType == CommandType.Separator || command.CommandType == CommandType.Separator)
+                if (IsSeparator(barCommand.CommandType) || IsSeparator(command.CommandType))
                     Items.Add(new ToolStripSeparator());
                 else if (command.CommandType == CommandType.ComboBoxCommand)
                     Items.Add(new ToolStripControlHost(command.GetUIComboBox()));

@@ -31,9 +31,12 @@ namespace Janus.Windows.UI.CommandBars
         public void BeginInit() { }
         public void EndInit() { }
 
+        /// <summary>Whether the bars' Add or Remove Buttons item shows.</summary>
+        public Janus.Windows.UI.InheritableBoolean ShowAddRemoveButton { get; set; }
+
         public event System.EventHandler<Janus.Windows.UI.CommandBars.DialogEventArgs> CustomizeDialogShown;
 
-        public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandClick;
+        public event Janus.Windows.UI.CommandBars.CommandEventHandler CommandClick;
         public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandControlValueChanged;
         public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandMouseHover;
 
@@ -56,8 +59,14 @@ namespace Janus.Windows.UI.CommandBars
         public UIContextMenu EditContextMenu { get { return editContextMenu; } }
 
         public bool AlwaysShowFullMenus { get; set; }
+
+        /// <summary>Whether the user may close, customize and merge the command bars (kept as set).</summary>
+        public Janus.Windows.UI.InheritableBoolean AllowClose { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AllowCustomize { get; set; }
+        public bool AllowMerge { get; set; } = true;
         public int DaysForInfrequency { get; set; }
         public bool LockCommandBars { get; set; }
+        public bool UseThemes { get; set; }
         public bool ShowQuickCustomizeMenu { get; set; } = true;
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
 

@@ -6,7 +6,7 @@ namespace Janus.Windows.UI.CommandBars
 {
     public class UIContextMenu : System.Windows.Forms.ContextMenuStrip, System.ComponentModel.ISupportInitialize
     {
-        public event System.EventHandler<Janus.Windows.UI.CommandBars.CommandEventArgs> CommandClick;
+        public event Janus.Windows.UI.CommandBars.CommandEventHandler CommandClick;
 
         private readonly UICommandCollection commands = new UICommandCollection();
         private UICommandManager commandManager;
@@ -25,9 +25,21 @@ namespace Janus.Windows.UI.CommandBars
         }
 
         public string Key { get; set; }
+        public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
 
         public void BeginInit() { SuspendLayout(); }
         public void EndInit() { ResumeLayout(); ShowCommands(); }
+
+        /// <summary>Shows the menu over the control at the mouse pointer.</summary>
+        public void Show(System.Windows.Forms.Control control)
+        {
+            Show(control, control.PointToClient(System.Windows.Forms.Cursor.Position));
+        }
+
+        private static bool IsSeparator(CommandType type)
+        {
+            return type == CommandType.Separator || type == CommandType.MenuSeparator;
+        }
 
         private void ShowCommands()
         {
@@ -35,7 +47,7 @@ namespace Janus.Windows.UI.CommandBars
             foreach (UICommand menuCommand in commands)
             {
                 UICommand command = commandManager == null ? menuCommand : commandManager.Resolve(menuCommand);
-                if (menuCommand.CommandType == CommandType.Separator || command.CommandType == CommandType.Separator)
+                if (IsSeparator(menuCommand.CommandType) || IsSeparator(command.CommandType))
                 {
                     Items.Add(new ToolStripSeparator());
                     continue;

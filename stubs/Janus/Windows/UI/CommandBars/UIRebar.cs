@@ -16,5 +16,6 @@ namespace Janus.Windows.UI.CommandBars
         public Janus.Windows.UI.InheritableBoolean UseThemes { get; set; }
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
         public System.Drawing.Color OfficeCustomColor { get; set; }
+        public Janus.Windows.UI.Office2007ColorScheme Office2007ColorScheme { get; set; }
     }
 }

@@ -6,6 +6,7 @@ namespace Janus.Windows.UI.Dock
         Line,
         Page,
         Pixel,
-        Automatic
+        Automatic,
+        Both
     }
 }

@@ -1,7 +1,11 @@
-// Stands in for Janus.Windows.UI.Dock.UIPager (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Janus.Windows.UI.Dock.UIPager: a panel that scrolls the control it holds.
 namespace Janus.Windows.UI.Dock
 {
-    public class UIPager
+    public class UIPager : System.Windows.Forms.Panel
     {
+        public UIPager()
+        {
+            AutoScroll = true;
+        }
     }
 }

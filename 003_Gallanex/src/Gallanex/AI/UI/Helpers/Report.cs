@@ -14,7 +14,7 @@ using Gallanex.AI.Reports;
 using Gallanex.AI.UI.controls;
 using Gallanex.AI.UI.forms;
 using Gallanex.UI.Common.ControlsFact.FormWait;
-using Enumerators;
+using static Enumerators;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;

@@ -18,13 +18,13 @@ using DevExpress.XtraGrid.Views.Grid;
 using DevExpress.XtraPrinting.Control;
 using DevExpress.XtraReports.Parameters;
 using DevExpress.XtraReports.UI;
-using Gallanex.AI.Common.HelpersACTData;
+using static Gallanex.AI.Common.HelpersACTData;
 using Gallanex.AI.Configuration;
 using Gallanex.AI.Listeners;
 using Gallanex.AI.Messages;
 using Gallanex.AI.UI.helpers;
 using Gallanex.UI.Common;
-using Enumerators;
+using static Enumerators;
 using System.Net.Http;
 
 namespace Gallanex.AI.UI.forms

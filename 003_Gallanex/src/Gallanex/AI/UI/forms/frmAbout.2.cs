@@ -11,7 +11,7 @@ using Act.Framework;
 using Act.UI;
 using Act.UI.Core;
 using Act.UI.LayoutDesigner;
-using Gallanex.AI.Common.HelpersACTData;
+using static Gallanex.AI.Common.HelpersACTData;
 using Gallanex.AI.UI.helpers;
 using Microsoft.Win32;
 using Newtonsoft.Json;

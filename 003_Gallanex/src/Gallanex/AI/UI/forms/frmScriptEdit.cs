@@ -5,7 +5,7 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraPrinting;
 using DevExpress.XtraGrid;
 using DevExpress.XtraPrinting.Drawing;
-using Gallanex.AI.Common.HelpersACTData;
+using static Gallanex.AI.Common.HelpersACTData;
 using DevExpress.XtraRichEdit.Commands;
 using DevExpress.XtraRichEdit.Menu;
 using DevExpress.Printing;

@@ -4,10 +4,14 @@ namespace Act.Framework.ComponentModel.Core.Dashboard
 {
     public class ActFrameworkDashboardComponent
     {
-        public event System.EventHandler Connected;
-        public event System.EventHandler Display;
+        // Raised without arguments: the dashboard components hand parameterless methods to them.
+        public event System.Action Connected;
+        public event System.Action Display;
 
-        protected virtual void OnConnected() { Connected?.Invoke(this, System.EventArgs.Empty); }
-        protected virtual void OnDisplay() { Display?.Invoke(this, System.EventArgs.Empty); }
+        /// <summary>The framework the dashboard is connected to (null until it is).</summary>
+        public Act.Framework.ActFramework Framework { get; set; }
+
+        protected virtual void OnConnected() { Connected?.Invoke(); }
+        protected virtual void OnDisplay() { Display?.Invoke(); }
     }
 }

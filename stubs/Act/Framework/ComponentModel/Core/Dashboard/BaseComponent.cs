@@ -11,6 +11,14 @@ namespace Act.Framework.ComponentModel.Core.Dashboard
         public string Footer { get; set; }
         public bool ShowFooter { get; set; }
         public bool ShowFilterButton { get; set; }
+        public bool ShowHeader { get; set; } = true;
+
+        /// <summary>The filter text shown in the component's filter bar.</summary>
+        public string FilterText { get; set; } = "";
+        public FilterBarPlacement FilterBarLocation { get; set; }
+
+        /// <summary>The dashboard's framework side of this component (as FrameworkDashboardComponent).</summary>
+        public ActFrameworkDashboardComponent FrameworkComponent { get { return FrameworkDashboardComponent; } }
 
         public event System.EventHandler<FilterEventArgs> FilterClick;
 

@@ -11,5 +11,11 @@ namespace Microsoft.Office.Interop.Excel
         public object Underline { get; set; } = false;
         public object Name { get; set; } = "Calibri";
         public object Size { get; set; } = 11.0;
+        public object FontStyle { get; set; } = "Regular";
+        public object Superscript { get; set; } = false;
+        public object Subscript { get; set; } = false;
+        public object OutlineFont { get; set; } = false;
+        public object Shadow { get; set; } = false;
+        public object ColorIndex { get; set; }
     }
 }

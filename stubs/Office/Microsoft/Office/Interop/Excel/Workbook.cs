@@ -7,6 +7,14 @@ namespace Microsoft.Office.Interop.Excel
 {
     public class Workbook
     {
+        /// <summary>A new workbook of one empty sheet ("Sheet1").</summary>
+        internal Workbook()
+        {
+            Name = "Book1";
+            FullName = Name;
+            Worksheets = new Sheets(new List<Worksheet> { new Worksheet { Name = "Sheet1" } });
+        }
+
         internal Workbook(string fileName)
         {
             if (!File.Exists(fileName)) throw new FileNotFoundException("Excel stand-in: no file " + fileName, fileName);
@@ -18,13 +26,30 @@ namespace Microsoft.Office.Interop.Excel
                 sheets.Add(new Worksheet { Name = Path.GetFileNameWithoutExtension(fileName) });
             else
                 throw new System.NotSupportedException("Excel stand-in: reads .csv and .txt workbooks only: " + fileName);
-            Worksheets = sheets;
+            Worksheets = new Sheets(sheets);
         }
 
         public string Name { get; private set; }
         public string FullName { get; private set; }
 
         /// <summary>The worksheets, in workbook order.</summary>
-        public IEnumerable<Worksheet> Worksheets { get; private set; }
+        public Sheets Worksheets { get; private set; }
+
+        /// <summary>The first sheet (the stand-in does not switch sheets).</summary>
+        public Worksheet ActiveSheet { get { return Worksheets[1]; } }
+
+        /// <summary>Writes the first sheet's cells as comma-separated text (whatever the file's extension; the stand-in
+        /// has no Excel file format), quoting every value, one line per row.</summary>
+        public void SaveAs(string Filename)
+        {
+            File.WriteAllText(Filename, ActiveSheet.ToText());
+            FullName = Path.GetFullPath(Filename);
+            Name = Path.GetFileName(Filename);
+        }
+
+        public void Close(bool SaveChanges = false)
+        {
+            if (SaveChanges && File.Exists(FullName)) SaveAs(FullName);
+        }
     }
 }

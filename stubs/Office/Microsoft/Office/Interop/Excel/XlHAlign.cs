@@ -3,6 +3,9 @@ namespace Microsoft.Office.Interop.Excel
 {
     public enum XlHAlign
     {
-        xlHAlignGeneral = 1
+        xlHAlignGeneral = 1,
+        xlHAlignCenter = -4108,
+        xlHAlignLeft = -4131,
+        xlHAlignRight = -4152
     }
 }

@@ -9,6 +9,16 @@ namespace Microsoft.Office.Interop.Word
     {
         public bool Visible { get; set; }
 
+        /// <summary>The open documents.</summary>
+        public Documents Documents { get; } = new Documents();
+
+        public WdWindowState WindowState { get; set; }
+
+        /// <summary>The current selection: a range of the active document's text.</summary>
+        public Range Selection { get; } = new Range();
+
+        public int Top { get; set; }
+
         /// <summary>True once Quit was called.</summary>
         public bool HasQuit { get; private set; }
 

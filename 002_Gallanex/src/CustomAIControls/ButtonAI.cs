@@ -1,0 +1,67 @@
+namespace CustomAIControls
+{
+    /// <summary>
+    /// The base of the AI Studio's buttons (ButtonButton, ButtonEvent, ButtonToolbar, ButtonReport): a button that
+    /// carries its script, prompt, field and event settings and what the designer may do with it.
+    /// Written from its callers: no folder holds it.
+    /// </summary>
+    public class ButtonAI : DevExpress.XtraEditors.SimpleButton
+    {
+        /// <summary>What the designer may do with the button.</summary>
+        public class ButtonCapabilities
+        {
+            public bool CanResize { get; set; }
+            public bool CanDrag { get; set; }
+            public bool CanSelect { get; set; }
+        }
+
+        private readonly ButtonCapabilities capabilities = new ButtonCapabilities();
+        private string buttonName;
+        private bool isSelected;
+
+        public ButtonCapabilities Capabilities { get { return capabilities; } }
+
+        public string OriginalPrompt { get; set; }
+        public string ACTCodeSnippet { get; set; }
+        public string ACTField { get; set; }
+        public bool AIEnabled { get; set; }
+        public string EntityName { get; set; }
+        public string EventName { get; set; }
+        public Enumerators.AiDesignMode EventType { get; set; }
+
+        /// <summary>The button's name, which is also the text it shows.</summary>
+        public string ButtonName
+        {
+            get { return buttonName; }
+            set { buttonName = value; Text = value; }
+        }
+
+        /// <summary>The ACT! window and database the button works on (none while it is a designer template).</summary>
+        public Act.UI.ActApplication HostApplication { get; set; }
+        public Act.Framework.ActFramework HostFramework { get; set; }
+
+        /// <summary>Whether the designer is active over the button.</summary>
+        public bool ImpactDesignerMode { get; set; }
+
+        /// <summary>What a click does outside the designer; the buttons override it.</summary>
+        protected virtual void OnButtonClick() { }
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            base.OnClick(e);
+            if (!ImpactDesignerMode) OnButtonClick();
+        }
+
+        /// <summary>Whether the designer has the button selected; a change repaints it.</summary>
+        public bool IsSelected
+        {
+            get { return isSelected; }
+            set
+            {
+                if (isSelected == value) return;
+                isSelected = value;
+                Invalidate();
+            }
+        }
+    }
+}

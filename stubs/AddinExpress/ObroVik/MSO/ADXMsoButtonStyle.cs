@@ -1,0 +1,13 @@
+// Stands in for ObroVik.MSO.ADXMsoButtonStyle (Add-in Express for Office, outside code that can't be had): how a command bar button shows its icon and caption.
+namespace ObroVik.MSO
+{
+    public enum ADXMsoButtonStyle
+    {
+        msoButtonAutomatic = 0,
+        msoButtonIcon = 1,
+        msoButtonCaption = 2,
+        msoButtonIconAndCaption = 3,
+        adxMsoButtonIconAndCaption = 3,
+        adxMsoButtonIconAndWrapCaption = 7
+    }
+}

@@ -1,0 +1,10 @@
+// Stands in for ObroVik.MSO.ADXOlInspectorItemTypes (Add-in Express for Office, outside code that can't be had): the Outlook item kinds a control shows for in an item window.
+namespace ObroVik.MSO
+{
+    [System.Flags]
+    public enum ADXOlInspectorItemTypes
+    {
+        oliiUnknown = 0,
+        oliiDefault = 1
+    }
+}

@@ -1,0 +1,5 @@
+// Stands in for ObroVik.MSO.ADXRibbonOnAction_EventHandler (Add-in Express for Office, outside code that can't be had): the handler of a ribbon button's click.
+namespace ObroVik.MSO
+{
+    public delegate void ADXRibbonOnAction_EventHandler(object sender, IRibbonControl control, bool pressed);
+}

@@ -1,0 +1,9 @@
+// Stands in for ObroVik.MSO.IRibbonControl (Add-in Express for Office, outside code that can't be had): the ribbon control a ribbon event comes from.
+namespace ObroVik.MSO
+{
+    public interface IRibbonControl
+    {
+        string Id { get; }
+        object Context { get; }
+    }
+}

@@ -1,0 +1,30 @@
+// Stands in for DevExpress.XtraBars.BarItem (outside code that can't be had): the base of the bar and ribbon items; it keeps what the code sets and raises ItemClick on PerformClick.
+namespace DevExpress.XtraBars
+{
+    public class BarItem : System.ComponentModel.Component
+    {
+        private BarItemImageOptions imageOptions;
+
+        public event System.EventHandler<ItemClickEventArgs> ItemClick;
+
+        public string Caption { get; set; }
+        public bool Enabled { get; set; } = true;
+        public string Name { get; set; }
+        public int Id { get; set; }
+        public int LargeWidth { get; set; }
+        public bool CausesValidation { get; set; }
+        public BarItemVisibility Visibility { get; set; } = BarItemVisibility.Always;
+        public BarShortcut ItemShortcut { get; set; }
+        public object Tag { get; set; }
+
+        /// <summary>The item's small and large images, as set.</summary>
+        public BarItemImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new BarItemImageOptions()); } }
+
+        /// <summary>Raises ItemClick as a click on the item does (nothing while disabled).</summary>
+        public void PerformClick()
+        {
+            if (!Enabled) return;
+            ItemClick?.Invoke(this, new ItemClickEventArgs(this));
+        }
+    }
+}

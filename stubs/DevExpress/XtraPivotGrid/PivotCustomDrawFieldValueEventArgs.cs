@@ -1,0 +1,13 @@
+// Stands in for DevExpress.XtraPivotGrid.PivotCustomDrawFieldValueEventArgs (outside code that can't be had): the header cell of a pivot grid being drawn.
+namespace DevExpress.XtraPivotGrid
+{
+    public class PivotCustomDrawFieldValueEventArgs : System.EventArgs
+    {
+        public PivotArea Area { get; set; }
+        public string DisplayText { get; set; }
+        public System.Drawing.Rectangle Bounds { get; set; }
+        public System.Drawing.Graphics Graphics { get; set; }
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        public bool Handled { get; set; }
+    }
+}

@@ -1,0 +1,44 @@
+// Stands in for DevExpress.XtraReports.UI.ReportPrintTool (outside code that can't be had): the print and preview
+// tool of a report.
+namespace DevExpress.XtraReports.UI
+{
+    public class ReportPrintTool
+    {
+        public ReportPrintTool(XtraReport report) : this(report, true) { }
+        public ReportPrintTool(XtraReport report, bool createDocument)
+        {
+            Report = report;
+            if (createDocument && report != null) report.CreateDocument();
+        }
+
+        public XtraReport Report { get; }
+
+        /// <summary>The report's document (its exports).</summary>
+        public DevExpress.XtraPrinting.PrintingSystem PrintingSystem { get { return Report.PrintingSystem; } }
+
+        /// <summary>Prints the report's rows, a line per row, on the default printer.</summary>
+        public void Print()
+        {
+            System.Data.DataTable table = Report.DataTable();
+            var lines = new System.Collections.Generic.List<string>();
+            if (table != null)
+                foreach (System.Data.DataRow r in table.Rows) lines.Add(string.Join("  ", System.Array.ConvertAll(r.ItemArray, System.Convert.ToString)));
+            int next = 0;
+            using (var document = new System.Drawing.Printing.PrintDocument { DocumentName = Report.DisplayName ?? Report.Name ?? "Report" })
+            {
+                document.PrintPage += (sender, e) =>
+                {
+                    float y = e.MarginBounds.Top;
+                    using (var font = new System.Drawing.Font("Arial", 9f))
+                        while (next < lines.Count && y + font.Height <= e.MarginBounds.Bottom)
+                        {
+                            e.Graphics.DrawString(lines[next++], font, System.Drawing.Brushes.Black, e.MarginBounds.Left, y);
+                            y += font.Height;
+                        }
+                    e.HasMorePages = next < lines.Count;
+                };
+                document.Print();
+            }
+        }
+    }
+}

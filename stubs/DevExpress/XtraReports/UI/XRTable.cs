@@ -1,0 +1,11 @@
+// Stands in for DevExpress.XtraReports.UI.XRTable (outside code that can't be had): a table of a report, its rows
+// of cells.
+namespace DevExpress.XtraReports.UI
+{
+    public class XRTable : XRControl
+    {
+        public XRTable() { Rows = new XRTableRowCollection(this); }
+
+        public XRTableRowCollection Rows { get; private set; }
+    }
+}

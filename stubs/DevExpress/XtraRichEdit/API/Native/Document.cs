@@ -1,0 +1,110 @@
+// Stands in for DevExpress.XtraRichEdit.API.Native.Document (outside code that can't be had): the document of a rich-edit control, over the control's text: sections, paragraphs (lines), styles, caret, paste, search and syntax colouring.
+namespace DevExpress.XtraRichEdit.API.Native
+{
+    public class Document
+    {
+        private readonly System.Windows.Forms.RichTextBox box;
+        private readonly System.Collections.Generic.Dictionary<int, TabInfoCollection> tabs = new System.Collections.Generic.Dictionary<int, TabInfoCollection>();
+        private int updates;
+
+        public Document(System.Windows.Forms.RichTextBox box)
+        {
+            this.box = box;
+            Sections.Add(new Section());
+        }
+
+        public DevExpress.Office.DocumentUnit Unit { get; set; } = DevExpress.Office.DocumentUnit.Document;
+        public SectionCollection Sections { get; } = new SectionCollection();
+        public CharacterStyleCollection CharacterStyles { get; } = new CharacterStyleCollection();
+        public CharacterProperties DefaultCharacterProperties { get; } = new CharacterProperties();
+
+        public string Text { get { return box.Text; } set { box.Text = value; } }
+
+        /// <summary>The paragraphs: one per line of the text (an empty text has one).</summary>
+        public ParagraphCollection Paragraphs
+        {
+            get
+            {
+                var list = new ParagraphCollection();
+                string text = box.Text ?? string.Empty;
+                int start = 0;
+                for (int i = 0; ; i++)
+                {
+                    int end = text.IndexOf('\n', start);
+                    if (end < 0)
+                    {
+                        list.Add(new Paragraph(this, i, start, text.Length - start));
+                        break;
+                    }
+                    list.Add(new Paragraph(this, i, start, end - start));
+                    start = end + 1;
+                }
+                return list;
+            }
+        }
+
+        /// <summary>Where the caret stands.</summary>
+        public DocumentPosition CaretPosition { get { return new DocumentPosition(box.SelectionStart); } }
+
+        public bool IsUpdateLocked { get { return updates > 0; } }
+        public void BeginUpdate() { updates++; }
+        public void EndUpdate() { if (updates > 0) updates--; }
+
+        /// <summary>Pastes the clipboard's text at the caret (replacing the selection).</summary>
+        public void Paste()
+        {
+            if (System.Windows.Forms.Clipboard.ContainsText())
+                box.SelectedText = System.Windows.Forms.Clipboard.GetText();
+        }
+
+        /// <summary>Every place the text occurs (case-insensitive unless CaseSensitive; whole words only with WholeWord).</summary>
+        public DocumentRange[] FindAll(string text, SearchOptions options)
+        {
+            var found = new System.Collections.Generic.List<DocumentRange>();
+            string body = box.Text ?? string.Empty;
+            if (string.IsNullOrEmpty(text)) return found.ToArray();
+            var comparison = (options & SearchOptions.CaseSensitive) != 0 ? System.StringComparison.Ordinal : System.StringComparison.OrdinalIgnoreCase;
+            int at = body.IndexOf(text, 0, comparison);
+            while (at >= 0)
+            {
+                bool whole = (options & SearchOptions.WholeWord) == 0
+                    || ((at == 0 || !IsWordChar(body[at - 1])) && (at + text.Length >= body.Length || !IsWordChar(body[at + text.Length])));
+                if (whole) found.Add(new DocumentRange(at, text.Length));
+                at = body.IndexOf(text, at + text.Length, comparison);
+            }
+            return found.ToArray();
+        }
+
+        /// <summary>Colours each token's characters with its properties' fore colour.</summary>
+        public void ApplySyntaxHighlight(System.Collections.Generic.List<SyntaxHighlightToken> tokens)
+        {
+            int selStart = box.SelectionStart, selLength = box.SelectionLength;
+            foreach (SyntaxHighlightToken token in tokens)
+            {
+                if (token.Start < 0 || token.End > box.TextLength) continue;
+                box.Select(token.Start, token.Length);
+                box.SelectionColor = token.Properties.ForeColor;
+            }
+            box.Select(selStart, selLength);
+        }
+
+        internal TabInfoCollection GetTabs(int paragraph)
+        {
+            TabInfoCollection list;
+            return tabs.TryGetValue(paragraph, out list) ? list : new TabInfoCollection();
+        }
+
+        internal void SetTabs(int paragraph, TabInfoCollection list)
+        {
+            tabs[paragraph] = list;
+            if (paragraph == 0 && list.Count > 0)
+            {
+                var positions = new int[list.Count];
+                for (int i = 0; i < list.Count; i++) positions[i] = (int)list[i].Position;
+                box.SelectionTabs = positions;
+            }
+        }
+
+        private static bool IsWordChar(char c) { return char.IsLetterOrDigit(c) || c == '_'; }
+    }
+}

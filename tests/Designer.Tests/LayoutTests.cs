@@ -1,0 +1,55 @@
+using System;
+using System.ComponentModel.Design;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Gallanex.UI.Designer;
+using Gallanex.UI.Designer.Host;
+using Gallanex.UI.Designer.Loader;
+using Xunit;
+
+namespace Designer.Tests
+{
+    /// <summary>A record form's layout: designed on the designer's surface, saved to its layout file, then
+    /// reopened in the designer and applied to the live form by FormLayoutSync (as the record forms do).</summary>
+    public class LayoutTests
+    {
+        [Fact]
+        public void LayoutSavedFromTheSurfaceReopensAndAppliesToALiveForm()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "designer-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            string file = Path.Combine(dir, "Contact.dly");
+            try
+            {
+                HostSurfaceManager manager = new HostSurfaceManager();
+                HostControl host = manager.GetNewHost(typeof(Form), LoaderType.BasicDesignerLoader, file, null, null, null, null);
+                IDesignerHost designer = host.DesignerHost;
+                TextBox city = (TextBox)designer.CreateComponent(typeof(TextBox), "txtCity");
+                city.Text = "Springfield";
+                city.Location = new Point(40, 25);
+                ((Control)designer.RootComponent).Controls.Add(city);
+                Assert.True(((BasicHostLoader)host.HostSurface.Loader).Save(false));
+
+                HostControl reopened = manager.GetNewHost(file, null, null, null);
+                TextBox designed = (TextBox)reopened.DesignerHost.Container.Components["txtCity"];
+                Assert.Equal("Springfield", designed.Text);
+                Assert.Equal(new Point(40, 25), designed.Location);
+
+                using (Form form = new Form())
+                {
+                    new FormLayoutSync(form, file, true);
+                    Control live = form.Controls.Find("txtCity", true).Single();
+                    Assert.IsType<TextBox>(live);
+                    Assert.Equal("Springfield", live.Text);
+                    Assert.Equal(new Point(40, 25), live.Location);
+                }
+            }
+            finally
+            {
+                Directory.Delete(dir, true);
+            }
+        }
+    }
+}
