@@ -751,7 +751,7 @@ Public Class frmOppToCustomTable
             Dim strErrorFile As String = GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "\OppToTableLog.txt"
 
             If OpenFile Then
-                Process.Start(strErrorFile)
+                System.Diagnostics.Process.Start(strErrorFile)
             Else
                 ' FileMode.Append creates the log if needed and writes at its end.
                 Dim fs As FileStream = New FileStream(strErrorFile, FileMode.Append, FileAccess.Write)

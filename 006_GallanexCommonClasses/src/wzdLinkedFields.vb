@@ -83,7 +83,7 @@ Public Class wzdLinkedFields
                         End If
                     Next
                 Case "PRODUCT_SERVICE"
-                    For Each Field As Opportunities.ProductFieldDescriptor In HostFramework.Products.GetFieldDescriptors()
+                    For Each Field As Act.Framework.Opportunities.ProductFieldDescriptor In HostFramework.Products.GetFieldDescriptors()
                         If Field.IsReadOnly = False Then
                             ' Product fields are keyed by display name only, and those with an
                             ' empty display name are left out.

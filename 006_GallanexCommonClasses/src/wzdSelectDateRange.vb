@@ -210,7 +210,7 @@ Public Class wzdSelectDateRange
         Catch ex As Exception
             ' Errors are shown but not rethrown, so the dialog still opens with whatever was
             ' loaded.
-            MessageBox.Show(ex.Message, "PopulateFields", vbOKOnly, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "PopulateFields", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -264,7 +264,7 @@ Public Class wzdSelectDateRange
                     Case Else
                         ' The caption is built from the class and method name so the message shows
                         ' where it came from.
-                        MessageBox.Show("Not supported.", Me.GetType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, vbOKOnly, MessageBoxIcon.Error)
+                        MessageBox.Show("Not supported.", Me.GetType.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 End Select
                 ' This reloads after every branch, including the unsupported one.

@@ -195,6 +195,8 @@ Partial Public Class Opportunities
                                     lstrType = "System.String"
                                 Case Act.Framework.Database.FieldDataType.Yes_No
                                     lstrType = "System.Boolean"
+                                Case Else
+                                    lstrType = "System.String"
                             End Select
                             ' A column that already exists but whose type differs from the type
                             ' mapped from the field's Act type is removed and added again. That
@@ -268,6 +270,8 @@ Partial Public Class Opportunities
                                     lstrType = "System.String"
                                 Case Act.Framework.Database.FieldDataType.Yes_No
                                     lstrType = "System.Boolean"
+                                Case Else
+                                    lstrType = "System.String"
                             End Select
                             If lstrType <> CType(dt.Columns(lstrFieldName.ToString.ToUpper).DataType.FullName, [String]) AndAlso _
                               lstrFieldName.ToUpper <> "OPPORTUNITY OPPORTUNITYID" Then

@@ -142,13 +142,13 @@ Public Class usrDateTimePicker
 						' Over a year, years are floor(days / 365.25) and months are round(days /
 						' 30) minus twelve per year. For example, 400 days gives 1 year and
 						' round(13.33) - 12 = 1 month, shown as "+1y 1m ".
-						Me.txtAge.Text = "+" & Convert.ToString(Math.Floor(iDiffDay / 365.25)) & "y " & Convert.ToInt32(Math.Round(iDiffDay / 30) - Math.Floor(iDiffDay / 365.25) * 12).ToString & "m "
+						Me.txtAge.Text = "+" & Convert.ToString(System.Math.Floor(iDiffDay / 365.25)) & "y " & Convert.ToInt32(System.Math.Round(iDiffDay / 30) - System.Math.Floor(iDiffDay / 365.25) * 12).ToString & "m "
 					ElseIf iDiffDay > 30 Then
 						' From 31 to 365 days, months are rounded and days are the remainder after
 						' whole 30-day blocks. For example, 40 days gives "+1m 10d".
-						Me.txtAge.Text = "+" & Convert.ToInt32(Math.Round((CDbl(iDiffDay) / 30))).ToString & "m " & (iDiffDay - (Convert.ToInt32(Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
+						Me.txtAge.Text = "+" & Convert.ToInt32(System.Math.Round((CDbl(iDiffDay) / 30))).ToString & "m " & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
 					Else
-						Me.txtAge.Text = "+" & (iDiffDay - (Convert.ToInt32(Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
+						Me.txtAge.Text = "+" & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
 					End If
 				Else
 					' Subtracts year, month and day fields separately, then borrows, the same way
@@ -169,22 +169,22 @@ Public Class usrDateTimePicker
 					If iDiffDay < 0 Then
 						Select Case Me.DateTimePicker1.Value.Month
 							Case 1, 3, 5, 7, 8, 10, 12
-								iDiffDay = 31 - Math.Abs(iDiffDay)
+								iDiffDay = 31 - System.Math.Abs(iDiffDay)
 							Case 4, 6, 9, 11
-								iDiffDay = 30 - Math.Abs(iDiffDay)
+								iDiffDay = 30 - System.Math.Abs(iDiffDay)
 							Case 2
 								' February counts 29 days in any year divisible by 4.
 								If Me.DateTimePicker1.Value.Year Mod 4 = 0 Then
-									iDiffDay = 29 - Math.Abs(iDiffDay)
+									iDiffDay = 29 - System.Math.Abs(iDiffDay)
 								Else
-									iDiffDay = 28 - Math.Abs(iDiffDay)
+									iDiffDay = 28 - System.Math.Abs(iDiffDay)
 								End If
 						End Select
 						iDiffMonth = iDiffMonth - 1
 					End If
 
 					If iDiffMonth < 0 Then
-						iDiffMonth = 12 - Math.Abs(iDiffMonth)
+						iDiffMonth = 12 - System.Math.Abs(iDiffMonth)
 						iDiffYear = iDiffYear - 1
 					End If
 

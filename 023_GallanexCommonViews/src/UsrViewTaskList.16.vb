@@ -146,8 +146,7 @@ Partial Public Class UsrViewTaskList
                   PreferencesView, _
                   CreateTypeDefault, _
                   ActivitiesCount, _
-                  ActivitiesCounter, _
-                  Nothing)
+                  ActivitiesCounter)
 
                     ' Each dialog is modal, so activities are merged one at a time in
                     ' selection order.

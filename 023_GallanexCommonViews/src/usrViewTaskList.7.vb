@@ -7,6 +7,7 @@ Partial Public Class UsrViewTaskList
     Inherits System.Windows.Forms.UserControl
 
 #Region " Internal work functions "
+#If False Then ' Repeat of 025's UsrViewTaskList.8.vb GetActivitiesforOpportunity (built there).
     ''' <summary>
     ''' Uses the whole small-date-time range, so only types, priorities, users and the saved show
     ''' flags filter the current opportunity's activities. Returns Nothing on any failure.
@@ -19,6 +20,7 @@ Partial Public Class UsrViewTaskList
             Return Nothing
         End Try
     End Function
+#End If
 
     ''' <summary>
     ''' Returns Nothing after logging if any step after the date range fails.
@@ -223,6 +225,7 @@ Partial Public Class UsrViewTaskList
     End Function
 #End Region
 
+#If False Then ' Repeats of members 025's UsrViewTaskList.8.vb declares (its copies are the ones built); only GetActivities above is joined from this file.
 #Region " Events "
 
     ''' <summary>
@@ -406,4 +409,5 @@ Partial Public Class UsrViewTaskList
         End Try
     End Sub
 
+#End If
 End Class

@@ -275,7 +275,7 @@ Partial Public Class UsrViewTaskList
       Me.ContextMenuACT.Close()
       Try
          ' get my id for delegates
-         Dim accessorId As Integer = HostFramework.Contacts.GetMyRecord.ID
+         Dim accessorId As Guid = HostFramework.Contacts.GetMyRecord.ID
          Dim calendarDelegateGrantor As CalendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(accessorId)
 
          Dim typAct As ActivityType = Nothing

@@ -202,7 +202,7 @@ Partial Public Class UsrViewTaskList
             Dim preferencesStartupPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\\Gallanex Impact V5\Gallanex.UI.Toolkit\"
             prefs = New Gallanex.Common.Classes.Preferences_Impact(preferencesStartupPath, String.Empty, HostFramework.CurrentDatabase)
 
-            Dim frmSelectEntity As New Gallanex.Common.Classes.frmSelectEntityAndSubItem(Me.HostApplication, Me.HostFramework, prefs, prefs.GetValue("AttachToParent.Entityname"))
+            Dim frmSelectEntity As New Gallanex.Common.Classes.frmSelectEntityAndSubItem(Me.HostApplication, Me.HostFramework, prefs, prefs.GetValue("AttachToParent.Entityname"), GallanexEnumorators.ApplicationMode.Runtime)
             Dim SelectedResult As System.Windows.Forms.DialogResult = System.Windows.Forms.DialogResult.None
             SelectedResult = frmSelectEntity.ShowDialog()
 

@@ -145,7 +145,7 @@ Partial Public Class frmAboutImpact
             Preferences.SetValue("Opportunity.SeriesSwitch.Increment", IIf(UiChkSeriesMaster.Checked = True, "TRUE", "FALSE"))
             Preferences.SetValue("Opportunity.SeriesSwitch.Documents", IIf(UiChkSeriesMasterDocument.Checked = True, "TRUE", "FALSE"))
             If cboFieldsOppOptions.SelectedItem IsNot Nothing Then _
-                Preferences.SetValue("SeriesSwitch.Documents.IncrementField", CType(cboFieldsOppOptions.SelectedItem, System.Windows.Forms.ComboBox).SelectedItem.DisplayName)
+                Preferences.SetValue("SeriesSwitch.Documents.IncrementField", CType(cboFieldsOppOptions.SelectedItem, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).DisplayName)
             Preferences.SetValue("Opportunity.AttachCurrentContact", IIf(UiChkAttachCurrentContact.Checked = True, "TRUE", "FALSE"))
 
             ' CheckState <> Unchecked means an Indeterminate box is also saved as TRUE. The same

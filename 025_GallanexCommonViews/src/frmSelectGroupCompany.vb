@@ -204,7 +204,7 @@ Public Class frmSelectGroupCompany
             'Load the Smart List
             Select Case SelectedEntityType
                 Case EntityType.Users
-                    _Users = Users.GetUsersAsContactList(Me.HostFramework)
+                    _Users = Gallanex.Common.Classes.Users.GetUsersAsContactList(Me.HostFramework)
                     ' All the optional descriptors share one Try. If one fails, the ones after it
                     ' are not added, and loading continues.
                     Try

@@ -323,12 +323,12 @@ Partial Public Class UsrViewTaskList
                 Dim strFileNameOutPutNameExt As String = Gallanex.Common.Utilities.Computer.JustExtension(objOpenDialog.FileName)
                 Dim dsPref As Common.DocEngine.PreferencesDataSet =
                     New Common.DocEngine.PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V5\\Gallanex.Common.DocEngine\")
-                strFileNameMerged = oDocuments.MergeTemplate(strFileNameTemplate, strFilenameOutPutFolder, strFileNameOutPutNameNoExt, strFileNameOutPutNameExt, dsPref)
+                strFileNameMerged = oDocuments.MergeTemplate(strFileNameTemplate, strFilenameOutPutFolder, strFileNameOutPutNameNoExt, strFileNameOutPutNameExt, dsPref, True)
 
                 'open the document
                 If System.IO.File.Exists(strFileNameMerged) Then
-                    Common.DocEngine.MergeDocuments.DocumentOpenWithVerb(Me.HostApplication, strFileNameMerged,
-                                                                  Me.HostApplication.ApplicationState.CurrentContact, Nothing, dsPref)
+                    Common.DocEngine.MergeDocuments.DocumentOpen(Me.HostApplication, strFileNameMerged,
+                                                                  Me.HostApplication.ApplicationState.CurrentContact, dsPref)
                 End If
             End If
 

@@ -12,7 +12,7 @@ Public Class UpdateOpportunitiesTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), File)
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(UpdateOpportunitiesTests).Assembly.Location), "sample.xml"), File)
         Dim Framework As New Act.Framework.ActFramework
         Framework.LogOn(File, "Alex Reed", "")
         Return Framework

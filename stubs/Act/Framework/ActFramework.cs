@@ -20,6 +20,8 @@ namespace Act.Framework
         public Users.UserManager Users { get; private set; }
         public Roles.RoleManager Roles { get; private set; }
         public CalendarDelegates.CalendarDelegateManager CalendarDelegates { get; private set; }
+        /// <summary>The activity series templates.</summary>
+        public global::Act.Framework.ActivitySeries.ActivitySeriesManager ActivitySeries { get; private set; }
         public SupplementalFiles.SupplementalFileManager SupplementalFileManager { get; private set; }
         /// <summary>Lookups of records by criteria.</summary>
         public Lookups.LookupManager Lookups { get; private set; }
@@ -118,6 +120,7 @@ namespace Act.Framework
             Users = new Users.UserManager(this);
             Roles = new Roles.RoleManager();
             CalendarDelegates = new CalendarDelegates.CalendarDelegateManager(this);
+            ActivitySeries = new global::Act.Framework.ActivitySeries.ActivitySeriesManager();
             SupplementalFileManager = new SupplementalFiles.SupplementalFileManager(databaseFile);
             Lookups = new Lookups.LookupManager(this);
             PickLists = new PickLists.PickListManager(this);

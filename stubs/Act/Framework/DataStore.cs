@@ -28,7 +28,7 @@ namespace Act.Framework
                      // what ActivityTemplate's members keep: links, alarm, invitation, keys, dates, recurrence, attachment
                      "CompanyIDs", "GroupIDs", "OpportunityIDs", "ResourceIDs", "LeadMinutes:Int32", "IsPrivate:Boolean",
                      "IsAlarmCleared:Boolean", "IsInvitationAcknowledged:Boolean", "InvitationStatus", "IsEvent:Boolean",
-                     "ExternalId", "SourceId:Guid", "MasterActivityId:Guid", "ActivitySeriesAppliedId:Guid",
+                     "ExternalId", "SourceId:Int32", "MasterActivityId:Guid", "ActivitySeriesAppliedId:Guid",
                      "RecurSourceActivityId:Guid", "CreateDate:DateTime", "EditDate:DateTime", "CreatorID:Guid",
                      "BannerColor:Int32", "OriginalTime:DateTime", "RecurPeriod", "RecurDayType", "RecurDayKind", "RecurDay:Int32",
                      "RecurFreq:Int32", "RecurMonth:Int32", "RecurModifier", "RecurEndDate:DateTime", "RecurEndless:Boolean",

@@ -54,6 +54,8 @@ namespace Act.UI
                 tabs.TabPages.Add("notesTab", "Notes");      // named as ACT!'s tabs are
                 tabs.TabPages.Add("historyTab", "History");
                 tabs.TabPages.Add("activitiesTab", "Activities");
+                // The history tab's own toolbar (plug-ins add their buttons to it).
+                tabs.TabPages["historyTab"].Controls.Add(new ToolStrip { Name = "toolStrip1", Dock = DockStyle.Top });
                 Splitter split = new Splitter { Name = viewName == "Act.UI.IContactDetailView" ? "Split" : viewName == "Act.UI.IOpportunityView" ? "splitter" : "splitter1", Dock = DockStyle.Top };
                 Controls.Add(tabs);
                 Controls.Add(split);

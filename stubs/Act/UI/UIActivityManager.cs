@@ -26,6 +26,13 @@ namespace Act.UI
         public void ShowCalendarWorkWeek(string name) { ShowCalendar(CalendarViewMode.WorkWeek); if (OnViewWorkWeekCalendar != null) OnViewWorkWeekCalendar(this, System.EventArgs.Empty); }
         public void ShowCalendarMonth(string name) { ShowCalendar(CalendarViewMode.Month); if (OnViewMonthCalendar != null) OnViewMonthCalendar(this, System.EventArgs.Empty); }
 
+        /// <summary>ACT opens its series dialog to apply an activity series template from this day. The stand-in holds
+        /// no series templates, so there is none to apply: it shows the calendar's day view, where a series would start.</summary>
+        public void ScheduleActivitySeries(System.DateTime start)
+        {
+            ShowCalendarDay(start.ToShortDateString());
+        }
+
         /// <summary>Schedules an activity of this type with these contacts (the current contact where none
         /// are given) from start to end, as the schedule dialog does when its defaults are accepted, and
         /// saves it; the calendar and task list show it.</summary>
@@ -78,6 +85,12 @@ namespace Act.UI
             ScheduleNewActivity(type, now, now.AddHours(1), contacts);
         }
 
+        /// <summary>Schedules an activity of this type with this contact, starting now for an hour.</summary>
+        public void ScheduleNewActivity(Act.Framework.Activities.ActivityType type, Act.Framework.Contacts.Contact contact)
+        {
+            ScheduleNewActivity(type, contact == null ? null : new Act.Framework.Contacts.ContactList(new[] { contact }));
+        }
+
         /// <summary>Schedules an activity of this type starting now for an hour, linked to the record (its
         /// ID in the activity's idsField: CompanyIDs, GroupIDs or OpportunityIDs), with no contact.</summary>
         private void ScheduleNewActivityLinked(Act.Framework.Activities.ActivityType type, string idsField, Act.Framework.MutableEntities.MutableEntity entity)
@@ -103,7 +116,7 @@ namespace Act.UI
         { ScheduleNewActivityLinked(type, "OpportunityIDs", opportunity); }
 
         /// <summary>Schedules an activity of this type with the current contact, starting now for an hour.</summary>
-        public void ScheduleNewActivity(Act.Framework.Activities.ActivityType type) { ScheduleNewActivity(type, null); }
+        public void ScheduleNewActivity(Act.Framework.Activities.ActivityType type) { ScheduleNewActivity(type, (Act.Framework.Contacts.ContactList)null); }
 
         /// <summary>The current week (Sunday 00:00 to Saturday 23:59:59) as the calendar shows it.</summary>
         public void CurrentWeek(ref System.DateTime start, ref System.DateTime end)

@@ -72,6 +72,9 @@ namespace Act.UI
             if (all.Count > 0) app.ApplicationState.CurrentOpportunity = all[0];
         }
 
+        /// <summary>The advanced query dialog with no criteria filled in.</summary>
+        public void ShowAdvancedQuery() { ShowAdvancedQuery(null); }
+
         /// <summary>The advanced query dialog: the contacts whose field holds a text become the current lookup.</summary>
         public void ShowAdvancedQuery(Act.Framework.Lookups.Criteria[] criteria)
         {

@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraTab.XtraTabControl (outside code that can't be had): the type that the project's declarations name.
 namespace DevExpress.XtraTab
 {
-    public class XtraTabControl : System.Windows.Forms.TabControl
+    public class XtraTabControl : System.Windows.Forms.TabControl, System.ComponentModel.ISupportInitialize
     {
         public event System.EventHandler<DevExpress.XtraTab.TabPageChangingEventArgs> SelectedPageChanging;
 
@@ -19,6 +19,17 @@ namespace DevExpress.XtraTab
         {
             base.OnSelectedIndexChanged(e);
             if (SelectedPageChanged != null) SelectedPageChanged(this, new TabPageChangedEventArgs(null, SelectedTab as XtraTabPage));
+        }
+
+        /// <summary>The designer's initialization: the layout waits until EndInit.</summary>
+        public void BeginInit()
+        {
+            SuspendLayout();
+        }
+
+        public void EndInit()
+        {
+            ResumeLayout();
         }
 
         /// <summary>The index of the page shown.</summary>

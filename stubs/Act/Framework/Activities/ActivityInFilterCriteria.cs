@@ -20,8 +20,18 @@ namespace Act.Framework.Activities
         {
             object v = field.GetValue(activity);
             string text = v == null ? "" : v.ToString();
+            // The owner of an activity is the user whose calendar it is on (the organizer's accessor ID, a user
+            // ID): it is found by that ID as well as by the ID of the user's contact record (a list of users as
+            // contacts gives those).
+            string userId = "";
+            if (field.Field == ActivityField.Owner || field.Field == ActivityField.OwnerId || field.Field == ActivityField.UserId || field.Field == ActivityField.OrganizeUserId)
+            {
+                Act.Framework.Users.User owner = activity.Framework == null ? null : activity.Framework.Users.GetUser(activity.AccessorId);
+                if (owner != null) userId = owner.ContactID.ToString();
+            }
             foreach (object want in values)
-                if (want != null && string.Equals(want.ToString(), text, StringComparison.OrdinalIgnoreCase)) return true;
+                if (want != null && (string.Equals(want.ToString(), text, StringComparison.OrdinalIgnoreCase)
+                    || (userId.Length > 0 && string.Equals(want.ToString(), userId, StringComparison.OrdinalIgnoreCase)))) return true;
             return false;
         }
 

@@ -82,7 +82,7 @@ namespace Act.Framework.Activities
         /// <summary>When the alarm rings: the start less the lead minutes.</summary>
         public DateTime AlarmDue { get { return OccurTime.AddMinutes(-LeadMinutes); } }
         public string ExternalId { get { return Record.Get("ExternalId", ""); } set { Record.Set("ExternalId", value); } }
-        public Guid SourceId { get { return Record.Get("SourceId", Guid.Empty); } set { Record.Set("SourceId", value); } }
+        public ActivityRecordSource SourceId { get { return (ActivityRecordSource)Record.Get("SourceId", 0); } set { Record.Set("SourceId", (int)value); } }
         public Guid MasterActivityId { get { return Record.Get("MasterActivityId", Guid.Empty); } set { Record.Set("MasterActivityId", value); } }
         public Guid ActivitySeriesAppliedId { get { return Record.Get("ActivitySeriesAppliedId", Guid.Empty); } set { Record.Set("ActivitySeriesAppliedId", value); } }
         public Guid RecurSourceActivityId { get { return Record.Get("RecurSourceActivityId", Guid.Empty); } set { Record.Set("RecurSourceActivityId", value); } }

@@ -25,6 +25,13 @@ namespace Act.Framework.Companies
             return new CompanyList(found);
         }
 
+        /// <summary>The companies of the list that are tagged in it, in the order of the sort criteria.</summary>
+        public CompanyList GetTaggedCompanies(Act.Shared.Collections.SortCriteria[] sortCriteria, CompanyList list)
+        {
+            if (list == null) throw new System.ArgumentNullException("list");
+            return new CompanyList(Act.Shared.Collections.TaggedItemCollection.Tagged(list.Items, list.TaggedItems, sortCriteria));
+        }
+
         /// <summary>All companies, in the order of the database.</summary>
         public CompanyList GetCompanies(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new CompanyList(GetAll()); }
 

@@ -5,6 +5,9 @@ namespace Act.Framework.Contacts
     {
         internal Contact(Record record) : base(record) { }
 
+        /// <summary>The ID of the user who manages the contact (Guid.Empty when none is set).</summary>
+        public System.Guid RecordManagerID { get { return Record.Get("RecordManagerID", System.Guid.Empty); } }
+
         public string FullName
         {
             get { return Record.Get<string>("FullName", ""); }

@@ -36,6 +36,13 @@ namespace Act.Framework.Contacts
             return new ContactList(found);
         }
 
+        /// <summary>The contacts of the list that are tagged in it, in the order of the sort criteria.</summary>
+        public ContactList GetTaggedContacts(Act.Shared.Collections.SortCriteria[] sortCriteria, ContactList list)
+        {
+            if (list == null) throw new System.ArgumentNullException("list");
+            return new ContactList(Act.Shared.Collections.TaggedItemCollection.Tagged(list.Items, list.TaggedItems, sortCriteria));
+        }
+
         public Contact GetMyRecord() { return Get(framework.CurrentUser.ContactID); }
 
         /// <summary>

@@ -54,7 +54,6 @@ namespace Act.Framework.Database
         Double2,
         Integer2,
         EmailAddress,
-        Timestamp,
         Blob,
         Link,
         Flag,

@@ -42,11 +42,12 @@ namespace Act.Framework.Database
             ACTFieldType = fieldType;
         }
 
-        /// <summary>A field of a custom entity (its record type is CustomEntity).</summary>
+        /// <summary>A field of a custom entity (its record type is CustomEntity); the display name is also its alias (callers pass the alias there and read it back as Alias).</summary>
         public FieldDescriptor(string name, string displayName, Act.Framework.CustomEntities.CustomEntityDescriptor entityDescriptor, FieldDataType fieldType)
             : this(name, displayName, RecordType.CustomEntity, fieldType)
         {
             EntityDescriptor = entityDescriptor;
+            Alias = displayName;
         }
 
         /// <summary>The custom entity the field belongs to (Nothing for the main record types).</summary>

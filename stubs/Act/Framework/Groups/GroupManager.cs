@@ -23,6 +23,13 @@ namespace Act.Framework.Groups
         }
 
         /// <summary>All groups, in the order of the database.</summary>
+        /// <summary>The groups of the list that are tagged in it, in the order of the sort criteria.</summary>
+        public GroupList GetTaggedGroups(Act.Shared.Collections.SortCriteria[] sortCriteria, GroupList list)
+        {
+            if (list == null) throw new System.ArgumentNullException("list");
+            return new GroupList(Act.Shared.Collections.TaggedItemCollection.Tagged(list.Items, list.TaggedItems, sortCriteria));
+        }
+
         public GroupList GetGroups(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new GroupList(GetAll()); }
 
         internal List<Group> GetAll()

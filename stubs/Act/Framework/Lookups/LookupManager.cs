@@ -54,6 +54,13 @@ namespace Act.Framework.Lookups
             return new ContactLookup(criteria, framework);
         }
 
+        /// <summary>A lookup of the contacts whose annual event in one of these date fields falls from start to end.</summary>
+        public AnnualEventLookup LookupAnnualEvent(System.Collections.ICollection fieldDescriptors, System.DateTime start, System.DateTime end)
+        {
+            if (fieldDescriptors == null) throw new System.ArgumentNullException("fieldDescriptors");
+            return new AnnualEventLookup(framework, fieldDescriptors, start, end);
+        }
+
         /// <summary>A lookup of just the contacts of the list.</summary>
         public ContactLookup LookupContacts(Act.Framework.Contacts.ContactList contacts)
         {

@@ -5,6 +5,8 @@ namespace Act.Framework.Lookups
     {
         Null, StringValue, EmptyString, Value,
         /// <summary>ACT!'s name of the blank value (pfMatches with it finds the empty fields).</summary>
-        pfBlank = EmptyString
+        pfBlank = EmptyString,
+        /// <summary>No value: the criterion's operator (IsBlank, IsNotBlank) needs none.</summary>
+        NotApplicable
     }
 }

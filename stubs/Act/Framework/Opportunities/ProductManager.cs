@@ -32,15 +32,15 @@ namespace Act.Framework.Opportunities
         }
 
         /// <summary>The products of the catalogue, in the order of the database.</summary>
-        public List<Product> GetProducts()
+        public ProductList GetProducts()
         {
             List<Product> all = new List<Product>();
             foreach (Record r in framework.Store.Records("Product")) all.Add(new Product(r));
-            return all;
+            return new ProductList(all);
         }
 
         /// <summary>The products of the catalogue (the stand-in does not sort them).</summary>
-        public List<Product> GetProducts(Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetProducts(); }
+        public ProductList GetProducts(Act.Shared.Collections.SortCriteria[] sortCriteria) { return GetProducts(); }
 
         /// <summary>A new product of the catalogue; Update() writes it.</summary>
         public Product CreateProduct() { return new Product(new Record(framework.Store, "Product", null)); }

@@ -17,6 +17,11 @@ namespace Act.Shared.Collections
             return -1;
         }
 
+        private readonly TaggedItemCollection taggedItems = new TaggedItemCollection();
+
+        /// <summary>The records of the list that are tagged (chosen) in its view.</summary>
+        public TaggedItemCollection TaggedItems { get { return taggedItems; } }
+
         /// <summary>The IDs of the records of a list that are tagged (selected) in its view.</summary>
         public class TaggedObjectCollection<TItem> : System.Collections.ObjectModel.Collection<System.Guid>
         {

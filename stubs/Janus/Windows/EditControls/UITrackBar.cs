@@ -3,5 +3,10 @@ namespace Janus.Windows.EditControls
 {
     public class UITrackBar : System.Windows.Forms.TrackBar
     {
+        /// <summary>The Janus track bar takes a transparent background (the forms set Color.Transparent).</summary>
+        public UITrackBar()
+        {
+            SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, true);
+        }
     }
 }

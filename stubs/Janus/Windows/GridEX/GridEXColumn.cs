@@ -7,6 +7,16 @@ namespace Janus.Windows.GridEX
     {
         private string key = "";
 
+        public GridEXColumn() { }
+
+        /// <summary>A column with this key (also its caption and data member until they are set).</summary>
+        public GridEXColumn(string key) { Key = key; Caption = key; DataMember = key; }
+
+        public GridEXColumn(string key, ColumnType columnType) : this(key) { ColumnType = columnType; }
+
+        /// <summary>The image of the grid's ImageList the column shows (-1: none).</summary>
+        public int ImageIndex { get; set; } = -1;
+
         public string Key
         {
             get { return key; }

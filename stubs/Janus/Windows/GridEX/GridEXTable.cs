@@ -122,6 +122,9 @@ namespace Janus.Windows.GridEX
             childTables.Add(table);
         }
 
+        /// <summary>Makes the table the root table of the grid (before any data source fills it).</summary>
+        internal void Attach(GridEX grid) { gridEX = grid; }
+
         internal void Fill(GridEX grid, object dataSource, string dataMember, PropertyDescriptor[] accessors, bool hierarchical)
         {
             gridEX = grid;

@@ -62,6 +62,9 @@ namespace Janus.Windows.Ribbon
         /// <summary>The images the commands' ImageIndex points into.</summary>
         public ImageList ImageList { get; set; }
 
+        /// <summary>The images of the large commands.</summary>
+        public ImageList LargeImageList { get; set; }
+
         public OfficeColorScheme OfficeColorScheme { get; set; }
 
         public Color OfficeCustomColor { get; set; }

@@ -6,8 +6,12 @@ using System.Windows.Forms;
 namespace Janus.Windows.UI.Dock
 {
 
-    public class UIPanelBase : Panel
+    public class UIPanelBase : Panel, System.ComponentModel.ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with these; the panel applies each setting as it is made.</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         private UIPanelGroup parentGroup;
         private bool autoHide;
         private PanelDockStyle dockStyle = PanelDockStyle.Left;

@@ -1,8 +1,12 @@
 // Stands in for Janus.Windows.UI.Dock.UIPanelManager (outside code that can't be had): the type that the project's declarations name.
 namespace Janus.Windows.UI.Dock
 {
-    public class UIPanelManager : System.ComponentModel.Component
+    public class UIPanelManager : System.ComponentModel.Component, System.ComponentModel.ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with these; the manager applies each setting as it is made.</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public event System.EventHandler<Janus.Windows.UI.Dock.PanelActionEventArgs> PanelDockStateChanged;
 
         private readonly UIPanelCollection panels;
