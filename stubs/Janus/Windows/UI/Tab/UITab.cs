@@ -23,6 +23,7 @@ namespace Janus.Windows.UI.Tab
 
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
         public Janus.Windows.UI.Office2007ColorScheme Office2007ColorScheme { get; set; }
+        public System.Drawing.Color Office2007CustomColor { get; set; }
         public System.Drawing.Color OfficeCustomColor { get; set; }
         public PageBorder PageBorder { get; set; }
         public TextOrientation TextOrientation { get; set; }
