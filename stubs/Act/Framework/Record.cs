@@ -48,6 +48,28 @@ namespace Act.Framework
             return false;
         }
 
+        /// <summary>The records of the table whose IDs this record's comma-separated field (such as ContactIDs) lists; IDs of records not found are passed over.</summary>
+        internal List<Record> LinkedRecords(string idsField, string table)
+        {
+            List<Record> list = new List<Record>();
+            foreach (string id in Get<string>(idsField, "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries))
+            {
+                DataRow r = Store.Table(table) == null ? null : Store.Find(table, new Guid(id));
+                if (r != null) list.Add(new Record(Store, table, r));
+            }
+            return list;
+        }
+
+        /// <summary>Sets the comma-separated field (such as ContactIDs) to the IDs of the entities given.</summary>
+        internal void SetLinks(string idsField, System.Collections.IEnumerable entities)
+        {
+            List<string> ids = new List<string>();
+            if (entities != null)
+                foreach (Act.Framework.MutableEntities.MutableEntity e in entities)
+                    if (e != null) ids.Add(e.ID.ToString());
+            Set(idsField, string.Join(",", ids.ToArray()));
+        }
+
         /// <summary>Raised after the record is written to the data file.</summary>
         internal event EventHandler Saved;
 

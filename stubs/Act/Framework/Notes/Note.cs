@@ -29,49 +29,29 @@ namespace Act.Framework.Notes
         /// <summary>The user (contact ID) who manages the note.</summary>
         public System.Guid ManageUserID { get { return Record.Get("ManagerID", System.Guid.Empty); } set { Record.Set("ManagerID", value); } }
 
-        private System.Collections.Generic.List<Record> Linked(string idsField, string table)
-        {
-            System.Collections.Generic.List<Record> list = new System.Collections.Generic.List<Record>();
-            foreach (string id in Record.Get<string>(idsField, "").Split(new[] { ',' }, System.StringSplitOptions.RemoveEmptyEntries))
-            {
-                System.Data.DataRow r = Record.Store.Table(table) == null ? null : Record.Store.Find(table, new System.Guid(id));
-                if (r != null) list.Add(new Record(Record.Store, table, r));
-            }
-            return list;
-        }
-
-        private void Link(string idsField, System.Collections.IEnumerable entities)
-        {
-            System.Collections.Generic.List<string> ids = new System.Collections.Generic.List<string>();
-            if (entities != null)
-                foreach (Act.Framework.MutableEntities.MutableEntity e in entities)
-                    if (e != null) ids.Add(e.ID.ToString());
-            Record.Set(idsField, string.Join(",", ids.ToArray()));
-        }
-
         /// <summary>The contacts the note is attached to.</summary>
         public Act.Framework.Contacts.ContactList ContactList
         {
-            get { return new Act.Framework.Contacts.ContactList(Linked("ContactIDs", "Contact").ConvertAll(r => new Act.Framework.Contacts.Contact(r))); }
-            set { Link("ContactIDs", value); }
+            get { return new Act.Framework.Contacts.ContactList(Record.LinkedRecords("ContactIDs", "Contact").ConvertAll(r => new Act.Framework.Contacts.Contact(r))); }
+            set { Record.SetLinks("ContactIDs", value); }
         }
 
         public Act.Framework.Companies.CompanyList CompanyList
         {
-            get { return new Act.Framework.Companies.CompanyList(Linked("CompanyIDs", "Company").ConvertAll(r => new Act.Framework.Companies.Company(r))); }
-            set { Link("CompanyIDs", value); }
+            get { return new Act.Framework.Companies.CompanyList(Record.LinkedRecords("CompanyIDs", "Company").ConvertAll(r => new Act.Framework.Companies.Company(r))); }
+            set { Record.SetLinks("CompanyIDs", value); }
         }
 
         public Act.Framework.Groups.GroupList GroupList
         {
-            get { return new Act.Framework.Groups.GroupList(Linked("GroupIDs", "Group").ConvertAll(r => new Act.Framework.Groups.Group(r))); }
-            set { Link("GroupIDs", value); }
+            get { return new Act.Framework.Groups.GroupList(Record.LinkedRecords("GroupIDs", "Group").ConvertAll(r => new Act.Framework.Groups.Group(r))); }
+            set { Record.SetLinks("GroupIDs", value); }
         }
 
         public Act.Framework.Opportunities.OpportunityList OpportunityList
         {
-            get { return new Act.Framework.Opportunities.OpportunityList(Linked("OpportunityIDs", "Opportunity").ConvertAll(r => new Act.Framework.Opportunities.Opportunity(r))); }
-            set { Link("OpportunityIDs", value); }
+            get { return new Act.Framework.Opportunities.OpportunityList(Record.LinkedRecords("OpportunityIDs", "Opportunity").ConvertAll(r => new Act.Framework.Opportunities.Opportunity(r))); }
+            set { Record.SetLinks("OpportunityIDs", value); }
         }
     }
 }
