@@ -92,11 +92,7 @@ Public Class DataManager
 
         Try
 
-            Dim ConnectionString As String = String.Format( _
-            "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended" & _
-            " Properties=""Excel 12.0 Xml;HDR={1};IMEX=1""", strFilePath, If(hasHeaders, "Yes", "No"))
-
-            Using myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
+            Using myConn As New System.Data.OleDb.OleDbConnection(AceConnectionString(strFilePath, hasHeaders))
                 myConn.Open()
                 Dim da As New System.Data.OleDb.OleDbDataAdapter(New System.Data.OleDb.OleDbCommand(strSQL, myConn))
                 Dim dt As New DataTable(strSheetName)
@@ -135,10 +131,7 @@ Public Class DataManager
     Public Shared Function GetSheetName(ByVal strFilePath As String, ByVal intSheetNumber As Integer) As String
 
         Try
-            Dim ConnectionString As String = String.Format( _
-            "Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended" & _
-            " Properties=""Excel 12.0 Xml;HDR=Yes;IMEX=1""", strFilePath)
-            Using myConn As New System.Data.OleDb.OleDbConnection(ConnectionString)
+            Using myConn As New System.Data.OleDb.OleDbConnection(AceConnectionString(strFilePath, True))
                 myConn.Open()
                 Dim sheets As DataTable = myConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                 If sheets Is Nothing OrElse intSheetNumber < 1 OrElse intSheetNumber > sheets.Rows.Count Then Return Nothing
@@ -149,5 +142,11 @@ Public Class DataManager
             Return Nothing
         End Try
 
+    End Function
+
+    ' The ACE provider's connection to an .xlsx workbook; hasHeaders takes the first row as column names.
+    Private Shared Function AceConnectionString(ByVal strFilePath As String, ByVal hasHeaders As Boolean) As String
+        Return String.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended" & _
+            " Properties=""Excel 12.0 Xml;HDR={1};IMEX=1""", strFilePath, If(hasHeaders, "Yes", "No"))
     End Function
 End Class

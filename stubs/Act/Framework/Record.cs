@@ -66,7 +66,7 @@ namespace Act.Framework
             List<string> ids = new List<string>();
             if (entities != null)
                 foreach (Act.Framework.MutableEntities.MutableEntity e in entities)
-                    if (e != null) ids.Add(e.ID.ToString());
+                    if (e != null && e.ID != Guid.Empty) ids.Add(e.ID.ToString());
             Set(idsField, string.Join(",", ids.ToArray()));
         }
 

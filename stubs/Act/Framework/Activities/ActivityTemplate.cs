@@ -281,9 +281,9 @@ namespace Act.Framework.Activities
         public Act.Framework.Companies.CompanyList GetCompanies() { return Framework.Companies.GetCompaniesByID(null, LinkedIDs("CompanyIDs")); }
         public Act.Framework.Groups.GroupList GetGroups() { return Framework.Groups.GetGroupsByID(null, LinkedIDs("GroupIDs")); }
         public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return Framework.Opportunities.GetOpportunitiesByID(null, LinkedIDs("OpportunityIDs")); }
-        public void SetCompanies(Act.Framework.Companies.CompanyList list) { SetLinked("CompanyIDs", list); }
-        public void SetGroups(Act.Framework.Groups.GroupList list) { SetLinked("GroupIDs", list); }
-        public void SetOpportunities(Act.Framework.Opportunities.OpportunityList list) { SetLinked("OpportunityIDs", list); }
+        public void SetCompanies(Act.Framework.Companies.CompanyList list) { Record.SetLinks("CompanyIDs", list); }
+        public void SetGroups(Act.Framework.Groups.GroupList list) { Record.SetLinks("GroupIDs", list); }
+        public void SetOpportunities(Act.Framework.Opportunities.OpportunityList list) { Record.SetLinks("OpportunityIDs", list); }
         /// <summary>The linked companies / groups as a text (their names).</summary>
         public string CurrentStateCompanies { get { return Names(GetCompanies()); } }
         public string CurrentStateGroups { get { return Names(GetGroups()); } }
@@ -311,14 +311,6 @@ namespace Act.Framework.Activities
             System.Collections.Generic.List<Guid> ids = new System.Collections.Generic.List<Guid>();
             foreach (string id in Record.Get(field, "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) ids.Add(new Guid(id));
             return ids.ToArray();
-        }
-
-        private void SetLinked(string field, System.Collections.IEnumerable list)
-        {
-            System.Collections.Generic.List<string> ids = new System.Collections.Generic.List<string>();
-            if (list != null)
-                foreach (Act.Framework.MutableEntities.MutableEntity e in list) ids.Add(e.ID.ToString());
-            Record.Set(field, string.Join(",", ids.ToArray()));
         }
 
         private Act.Framework.ActivityResources.ActivityResourceCollection resources;

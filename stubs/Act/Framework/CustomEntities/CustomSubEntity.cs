@@ -13,32 +13,32 @@ namespace Act.Framework.CustomEntities
         public event System.EventHandler Updated;
 
         // The parents a record is attached to, kept as lists of IDs; Update() writes them.
-        public void SetContacts(Act.Framework.Contacts.ContactList contacts) { SetLinks("ContactIDs", contacts); }
-        public void SetCompanies(Act.Framework.Companies.CompanyList companies) { SetLinks("CompanyIDs", companies); }
-        public void SetGroups(Act.Framework.Groups.GroupList groups) { SetLinks("GroupIDs", groups); }
-        public void SetOpportunities(Act.Framework.Opportunities.OpportunityList opportunities) { SetLinks("OpportunityIDs", opportunities); }
+        public void SetContacts(Act.Framework.Contacts.ContactList contacts) { Record.SetLinks("ContactIDs", contacts); }
+        public void SetCompanies(Act.Framework.Companies.CompanyList companies) { Record.SetLinks("CompanyIDs", companies); }
+        public void SetGroups(Act.Framework.Groups.GroupList groups) { Record.SetLinks("GroupIDs", groups); }
+        public void SetOpportunities(Act.Framework.Opportunities.OpportunityList opportunities) { Record.SetLinks("OpportunityIDs", opportunities); }
 
         /// <summary>Detach the record from all its contacts, companies, groups or opportunities (Update() writes it).</summary>
-        public void ClearContacts() { SetLinks("ContactIDs", null); }
-        public void ClearCompanies() { SetLinks("CompanyIDs", null); }
-        public void ClearGroups() { SetLinks("GroupIDs", null); }
-        public void ClearOpportunities() { SetLinks("OpportunityIDs", null); }
+        public void ClearContacts() { Record.SetLinks("ContactIDs", null); }
+        public void ClearCompanies() { Record.SetLinks("CompanyIDs", null); }
+        public void ClearGroups() { Record.SetLinks("GroupIDs", null); }
+        public void ClearOpportunities() { Record.SetLinks("OpportunityIDs", null); }
 
         public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
-            return new Act.Framework.Contacts.ContactList(Linked("ContactIDs", "Contact", r => new Act.Framework.Contacts.Contact(r)));
+            return new Act.Framework.Contacts.ContactList(Record.LinkedRecords("ContactIDs", "Contact").ConvertAll(r => new Act.Framework.Contacts.Contact(r)));
         }
         public Act.Framework.Companies.CompanyList GetCompanies(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
-            return new Act.Framework.Companies.CompanyList(Linked("CompanyIDs", "Company", r => new Act.Framework.Companies.Company(r)));
+            return new Act.Framework.Companies.CompanyList(Record.LinkedRecords("CompanyIDs", "Company").ConvertAll(r => new Act.Framework.Companies.Company(r)));
         }
         public Act.Framework.Groups.GroupList GetGroups(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
-            return new Act.Framework.Groups.GroupList(Linked("GroupIDs", "Group", r => new Act.Framework.Groups.Group(r)));
+            return new Act.Framework.Groups.GroupList(Record.LinkedRecords("GroupIDs", "Group").ConvertAll(r => new Act.Framework.Groups.Group(r)));
         }
         public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
-            return new Act.Framework.Opportunities.OpportunityList(Linked("OpportunityIDs", "Opportunity", r => new Act.Framework.Opportunities.Opportunity(r)));
+            return new Act.Framework.Opportunities.OpportunityList(Record.LinkedRecords("OpportunityIDs", "Opportunity").ConvertAll(r => new Act.Framework.Opportunities.Opportunity(r)));
         }
 
         // The attached records in the order they were attached (no sort criteria).
@@ -54,26 +54,6 @@ namespace Act.Framework.CustomEntities
         public System.Guid RecordManagerID
         {
             get { string id = Record.Get<string>("RecordManagerIDs", ""); return string.IsNullOrEmpty(id) ? System.Guid.Empty : new System.Guid(id.Split(',')[0].Trim()); }
-        }
-
-        private void SetLinks(string column, System.Collections.IEnumerable records)
-        {
-            var ids = new System.Collections.Generic.List<string>();
-            if (records != null)
-                foreach (Act.Framework.MutableEntities.MutableEntity e in records)
-                    if (e != null && e.ID != System.Guid.Empty) ids.Add(e.ID.ToString());
-            Record.Set(column, string.Join(",", ids.ToArray()));
-        }
-
-        private System.Collections.Generic.List<T> Linked<T>(string column, string table, System.Func<Record, T> make)
-        {
-            var found = new System.Collections.Generic.List<T>();
-            foreach (string id in (Record.Get<string>(column, "") ?? "").Split(new[] { ',' }, System.StringSplitOptions.RemoveEmptyEntries))
-            {
-                System.Data.DataRow row = Record.Store.Find(table, new System.Guid(id));
-                if (row != null) found.Add(make(new Record(Record.Store, table, row)));
-            }
-            return found;
         }
     }
 }
