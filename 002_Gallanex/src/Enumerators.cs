@@ -398,6 +398,8 @@ public static class Enumerators
         Button = 1,
         Event = 2,
         Toolbar = 3,
+        /// <summary>A script run when a screen loads (no control on the panel).</summary>
+        ScreenLoadEvent = 4,
         // The names the buttons give the same modes.
         ButtonMode = Button,
         EventMode = Event,

@@ -202,7 +202,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ' Margins are in hundredths of an inch, so 30 on each side gives 0.3 inch.
             Dim oMargins As New System.Drawing.Printing.Margins(30, 30, 30, 30)
             PrintForm1.PrinterSettings.DefaultPageSettings.Margins = oMargins
-            PrintForm1.PrintAction = Drawing.Printing.PrintAction.PrintToPreview
+            PrintForm1.PrintAction = System.Drawing.Printing.PrintAction.PrintToPreview
             PrintForm1.PrinterSettings.DefaultPageSettings.Landscape = bPrintLandscape
 
             ' The nav bar and designer toolbar are hidden and the background set to white so the
@@ -212,7 +212,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             usrPanelNavBar.Visible = False
 
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-            Dim cBack As Drawing.Color = BackColor
+            Dim cBack As System.Drawing.Color = BackColor
             BackColor = Color.White
 
             Application.DoEvents()
@@ -284,14 +284,14 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Else
                 Dim oMargins As New System.Drawing.Printing.Margins(30, 30, 30, 30)
                 PrintForm1.PrinterSettings.DefaultPageSettings.Margins = oMargins
-                PrintForm1.PrintAction = Drawing.Printing.PrintAction.PrintToPreview
+                PrintForm1.PrintAction = System.Drawing.Printing.PrintAction.PrintToPreview
                 PrintForm1.PrinterSettings.DefaultPageSettings.Landscape = bPrintLandscape
 
                 usrPanelNavBar.Visible = False
                 usrPanelNavBar.Visible = False
 
                 If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-                Dim cBack As Drawing.Color = BackColor
+                Dim cBack As System.Drawing.Color = BackColor
                 BackColor = Color.White
 
                 Application.DoEvents()

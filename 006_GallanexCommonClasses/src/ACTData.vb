@@ -269,6 +269,9 @@ Public Class ACTData
         ' Names the designer (034: its formula list, the quick-properties table choice) passes; new values.
         Templates = 283
         eCustomTable = 284
+        ' Names 023's usrViewGeneric lookups test (leads, appointment opportunities); new values.
+        Lead = 285
+        AppointmentOpportunity = 286
     End Enum
 
     ''' <summary>

@@ -440,7 +440,7 @@ Partial Public Class Activities
 
     Public Shared Function DuplicateActivity(ByRef HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal cActivity As Activity, ByVal EntityManagerExtended As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex), ByVal EntityManagerRelation As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex), ByVal SubEntityActivityExtended As Gallanex.Common.Classes.CustomSubEntityGallanex, ByVal PreferencesEntity As Preferences_View) As Act.Framework.Activities.Activity
         Try
-            Dim objDuplicate As New frmDuplicateOpportunity(HostApplication, HostFramework, cActivity, EntityManagerExtended, SubEntityActivityExtended, PreferencesEntity)
+            Dim objDuplicate As New frmDuplicate(HostApplication, HostFramework, cActivity, EntityManagerExtended, SubEntityActivityExtended, PreferencesEntity)
             If objDuplicate.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' The copy is made only when the dialog returns OK, with notifications suspended.
                 ' Any other result returns Nothing.

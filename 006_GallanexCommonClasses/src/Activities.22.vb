@@ -54,6 +54,9 @@ Partial Public Class Activities
         Modeless = 20
         Form = 21
         Dialogue = 22
+        ' Script's names: Standard is ACT's own dialog; ExtendedOld, the extended form mobile use gets.
+        Standard = ACT
+        ExtendedOld = 23
     End Enum
     Public Delegate Sub EventHandlerEntity(ByVal Activity As Act.Framework.Activities.Activity)
     ''' <summary>

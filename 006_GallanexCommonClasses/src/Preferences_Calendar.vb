@@ -225,6 +225,20 @@ Public Class Preferences_Calendar
         End Get
     End Property
 
+    ' The activity types of projects and the types' edit forms, beside the calendar's types (the
+    ' files the calendar's settings panel keeps them in).
+    ReadOnly Property xmlFileNameCalendarTypesProjects() As String
+        Get
+            Return CurrentDatabaseFolder & "\CalendarTypesProjects.xml"
+        End Get
+    End Property
+
+    ReadOnly Property xmlFileNameCalendarTypesEditForm() As String
+        Get
+            Return CurrentDatabaseFolder & "\CalendarTypesEditForm.xml"
+        End Get
+    End Property
+
     ReadOnly Property xmlFileNameCalendarAvailUsers() As String
         Get
             Return CurrentDatabaseFolder & "\CalendarAvailUsers.xml"

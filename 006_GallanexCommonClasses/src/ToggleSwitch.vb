@@ -33,11 +33,11 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
     Private actFieldDescriptor As FieldDescriptor
 
     ''' <summary>
-    ''' GetValue takes no parameters. VB relaxed delegate conversion lets it stand as an
-    ''' EventHandler. Both handlers are added in this order, so the value is reloaded before
-    ''' FieldChanged is re-hooked on the new record.
+    ''' GetValue takes no parameters, so the handler calls it from a lambda (Option Strict On
+    ''' takes no relaxed conversion here). Both handlers are added in this order, so the value is
+    ''' reloaded before FieldChanged is re-hooked on the new record.
     ''' </summary>
-    Private RefreshListDetailsEventHandler As EventHandler = AddressOf GetValue
+    Private RefreshListDetailsEventHandler As EventHandler = Sub(sender As Object, e As EventArgs) GetValue()
     Private RefreshDetailsEventHandler As EventHandler = AddressOf Math_CurrentContactChanged
 
     ''' <summary>

@@ -1467,7 +1467,7 @@ Public Class frmSubEntityItemEditGallanexOpps
             ' bindings before anything is saved.
             If Me.Validate() Then
 
-                Dim oImpactEventArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, ParentEntityGridEx:=Nothing, Preferences_Entity:=Nothing)
+                Dim oImpactEventArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, GridEXEntity:=Nothing, PreferencesGridEx:=Nothing)
                 RaiseEvent CustomSubEntityBeforeSave(Me.EntityBindingSource.Current, oImpactEventArgs)
 
                 ' A CustomSubEntityBeforeSave subscriber vetoes the save by setting Cancel, and

@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 Imports Act.Framework
 Imports Act.Framework.Activities
 Imports Act.Framework.Histories
+Imports Gallanex.Common.Classes.CustomControls
 
 Partial Public Class wzdFolderPicker
     Inherits Gallanex.Common.Classes.CustomControls.FormGallanex

@@ -329,7 +329,7 @@ Partial Public Class Activities
                             Case FieldDataType.RichText
                                 Dim fieldvalue As String = String.Empty
                                 Try
-                                    For Each c As Group In ActivityGroupList
+                                    For Each c As Act.Framework.Groups.Group In ActivityGroupList
                                         If GroupField.GetValue(c) IsNot Nothing Then fieldvalue = RTF.ConvertRTFtoTXT(GroupField.GetValue(c), RTFTextbox)
                                     Next
                                     Return fieldvalue
@@ -338,7 +338,7 @@ Partial Public Class Activities
                             Case Else
                                 Dim fieldvalue As String = String.Empty
                                 Try
-                                    For Each c As Group In ActivityGroupList
+                                    For Each c As Act.Framework.Groups.Group In ActivityGroupList
                                         If Not GroupField.GetValue(c) = Nothing Then
                                             fieldvalue = IIf(fieldvalue = String.Empty, "", fieldvalue + ", ") + (GroupField.GetValue(c)).ToString
                                         Else

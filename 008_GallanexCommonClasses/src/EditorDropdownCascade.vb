@@ -2,7 +2,7 @@ Imports Gallanex.Common.Utilities
 Imports Gallanex.Common.Utilities.Objects
 Imports Act.Framework
 Imports Act.Framework.ComponentModel
-Imports Gallanex.Common.Classes.Objects
+Imports ObjectNameSort = Gallanex.Common.Classes.Objects.ObjectNameSort
 Imports Gallanex.Common.Classes.CustomControls
 Imports Act.Framework.Contacts
 Imports Act.Framework.CustomEntities

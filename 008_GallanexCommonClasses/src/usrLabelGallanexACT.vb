@@ -77,10 +77,10 @@ Public Class usrLabelGallanexACT
 
         ' The column name is matched uppercased. The overload without a table name is tried first,
         ' then one scoped to TBL_OPPORTUNITY.
-        Dim cFD As Act.Framework.Opportunities.OpportunityFieldDescriptor = GetOpportunityFieldDescriptorByColumnName(HostFramework, _ACTField.ToUpper)
+        Dim cFD As Act.Framework.Opportunities.OpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByColumnName(HostFramework, _ACTField.ToUpper)
 
         If cFD Is Nothing Then
-            cFD = GetOpportunityFieldDescriptorByColumnName(HostFramework, "TBL_OPPORTUNITY", _ACTField.ToUpper)
+            cFD = Opportunities.GetOpportunityFieldDescriptorByColumnName(HostFramework, "TBL_OPPORTUNITY", _ACTField.ToUpper)
         End If
 
         ' When neither lookup finds the field, the previous caption is left as it was.
@@ -104,7 +104,7 @@ Public Class usrLabelGallanexACT
 
         ' Contacts are looked up by data member with the name as typed, with no table fallback.
         ' The display name is not trimmed here.
-        Dim cFD As Act.Framework.Contacts.ContactFieldDescriptor = GetContactFieldDescriptorByDataMember(HostFramework, _ACTField)
+        Dim cFD As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByDataMember(HostFramework, _ACTField)
 
         If cFD Is Nothing Then
             Return False

@@ -26,7 +26,7 @@ Public Class DashboardComponentCLP
     Inherits Framework.ComponentModel.Core.Dashboard.BaseComponent
 
 
-    Dim ACTApp As ActApplication = UI.ActApplication.Instance
+    Dim ACTApp As ActApplication = Act.UI.ActApplication.Instance
 
     Private usrViewContactList As usrGridExGeneric
 

@@ -26,7 +26,7 @@ Public Class DashboardComponentCVP
     ''' Field initializers run before the constructor body, so ACTApp is set when
     ''' InitializeComponent passes it to the calendar view.
     ''' </summary>
-    Dim ACTApp As ActApplication = UI.ActApplication.Instance
+    Dim ACTApp As ActApplication = Act.UI.ActApplication.Instance
 
     ''' <summary>
     ''' Built and docked to fill the panel in InitializeComponent, so it exists before the filter

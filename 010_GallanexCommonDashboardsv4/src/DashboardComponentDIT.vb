@@ -373,7 +373,7 @@ Public Class DashboardComponentDIT
                                                         ACTData.ACTTableName.CustomTable, _
                                                         Me.EntityName, _
                                                         Preferences, _
-                                                        True, , , _
+                                                        True, String.Empty, String.Empty, _
                                                         Me.ComponentID)
 
 

@@ -364,7 +364,7 @@ Public Class DashboardComponentDITPivotGrid
                     Else
                         ' Passing the component's Preferences and ComponentID keeps this view's
                         ' settings apart from other components on the dashboard.
-                        Me.usrViewSubGenericDashBoard = New usrViewGeneric(Me.HostApplication, Me.HostFramework, EntityViewMode.Dashboard, EntityTabMode.UseParentTab, HostApplicationType.TBS, ACTTableName.Table_Custom_SubEntity, Me.EntityName, Me.Preferences, True, String.Empty, String.Empty, Me.ComponentID)
+                        Me.usrViewSubGenericDashBoard = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Dashboard, GallanexEnumorators.EntityTabMode.UseParentTab, GallanexEnumorators.HostApplicationType.TBS, ACTTableName.Table_Custom_SubEntity, Me.EntityName, Me.Preferences, True, String.Empty, String.Empty, Me.ComponentID)
                         Me.Controls.Add(Me.usrViewSubGenericDashBoard)
                         Me.usrViewSubGenericDashBoard.Dock = DockStyle.Fill
                         ' BringToFront makes this the last control docked, so Fill takes only the

@@ -26,7 +26,7 @@ Public Class DashboardComponentTLP
     ''' Set before the constructor body runs, so InitializeComponent can pass it to the task list
     ''' view.
     ''' </summary>
-    Dim ACTApp As ActApplication = UI.ActApplication.Instance
+    Dim ACTApp As ActApplication = Act.UI.ActApplication.Instance
     Dim UsrViewTaskListDashBoard As UsrViewTaskList
 
 #Region " COnstructors etc"

@@ -84,7 +84,7 @@ Public Class usrGridEx
             ds = Preferences.GetSubEntitiesDataSet(HostFramework)
 
             Dim mCSEGallanexMgr As CustomSubEntityManager(Of CustomSubEntityGallanex)
-            mCSEGallanexMgr = CustomSubEntity.GetEntityManager(HostFramework, EntityName)
+            mCSEGallanexMgr = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, EntityName)
 
             Dim MyGridExDesigner As New frmGridExDesigner(Nothing, HostFramework, GridEX, ACTData.ACTTableName.Item, EntityName, mCSEGallanexMgr, oDSEntityItems, ds, Preferences)
             Dim result As DialogResult = DialogResult.Cancel

@@ -150,8 +150,8 @@ Partial Class usr6by6
     End Sub
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
-    Friend WithEvents SplitTop As System.Windows.Forms.SplitContainer
-    Friend WithEvents SplitMiddle As System.Windows.Forms.SplitContainer
-    Friend WithEvents SplitBottom As System.Windows.Forms.SplitContainer
+    Public WithEvents SplitTop As System.Windows.Forms.SplitContainer
+    Public WithEvents SplitMiddle As System.Windows.Forms.SplitContainer
+    Public WithEvents SplitBottom As System.Windows.Forms.SplitContainer
 
 End Class

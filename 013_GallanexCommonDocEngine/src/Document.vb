@@ -294,7 +294,7 @@ Public Class Document
                         Select Case intAfterAction
                             Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentAction.None
 
-                                MessageBox.Show("Document was attached : " & myAttachment.DisplayName, Gallanex.Common.DocEngine.AssemblyInfo.Product, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                                MessageBox.Show("Document was attached : " & myAttachment.DisplayName, DocEngine.AssemblyInfo.Product, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                             Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentAction.Open
                                 ' Opens the attached copy, not the temp file.
                                 myMergeDocuments.DocumentOpen(HostApplication, myAttachment.FileName, cContact, PreferencesPrint)
@@ -315,10 +315,10 @@ Public Class Document
                                     End If
                                 End If
 
-                                ' The subject comes from the merge Item when that is non-empty,
-                                ' otherwise from the attachment's display name. IIf evaluates both
-                                ' branches, so Item is called twice.
-                                Email.SendEmailviaOutLook(cContact, IIf(sMessageBody <> String.Empty, sMessageBody, String.Empty), IIf(myMergeDocuments.Item(PreferencesPrint) <> String.Empty, myMergeDocuments.Item(PreferencesPrint), myAttachment.DisplayName), lCreateHistory, False, False, myAttachment.FileName)
+                                ' The subject comes from the merge's EmailSubjectLine when that is
+                                ' non-empty, otherwise from the attachment's display name. IIf
+                                ' evaluates both branches, so EmailSubjectLine is called twice.
+                                Email.SendEmailviaOutLook(cContact, IIf(sMessageBody <> String.Empty, sMessageBody, String.Empty), IIf(myMergeDocuments.EmailSubjectLine(PreferencesPrint) <> String.Empty, myMergeDocuments.EmailSubjectLine(PreferencesPrint), myAttachment.DisplayName), lCreateHistory, False, False, myAttachment.FileName, True)
 
                             ' PrintStart sends the document's content as the message body with no
                             ' file attached. The fallback subject is the display name up to its
@@ -329,8 +329,8 @@ Public Class Document
 
                                 Email.SendEmailviaOutLook(cContact,
                                                           sMessageBody,
-                                                          IIf(myMergeDocuments.Item(PreferencesPrint) <> String.Empty, myMergeDocuments.Item(PreferencesPrint), IIf(myAttachment.DisplayName.IndexOf(".") <> -1, myAttachment.DisplayName.ToString.Substring(0, myAttachment.DisplayName.IndexOf(".")), myAttachment.DisplayName)),
-                                                          lCreateHistory, False, False)
+                                                          IIf(myMergeDocuments.EmailSubjectLine(PreferencesPrint) <> String.Empty, myMergeDocuments.EmailSubjectLine(PreferencesPrint), IIf(myAttachment.DisplayName.IndexOf(".") <> -1, myAttachment.DisplayName.ToString.Substring(0, myAttachment.DisplayName.IndexOf(".")), myAttachment.DisplayName)),
+                                                          lCreateHistory, False, False, String.Empty, True)
                             Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentAction.Print
                                 ' The shell "print" verb uses whatever program is registered for
                                 ' the file type. A type with no print verb makes Process.Start
@@ -340,7 +340,7 @@ Public Class Document
                                 myStartPrinter.WindowStyle = ProcessWindowStyle.Hidden
                                 myStartPrinter.FileName = myAttachment.FileName
                                 myStartPrinter.UseShellExecute = True
-                                Process.Start(myStartPrinter)
+                                System.Diagnostics.Process.Start(myStartPrinter)
                             Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentAction.Fax
                                 ' A fax number that is empty or absent compares equal to "", so
                                 ' faxing is skipped without a message.
@@ -1002,7 +1002,7 @@ Public Class Document
                                 myStartPrinter.WindowStyle = ProcessWindowStyle.Hidden
                                 myStartPrinter.FileName = myAttachment.FileName
                                 myStartPrinter.UseShellExecute = True
-                                Process.Start(myStartPrinter)
+                                System.Diagnostics.Process.Start(myStartPrinter)
 
                             Case GallanexEnumorators.DocumentAction.Fax
                                 ' The fax path reads CurrentContact without a null check, so a
@@ -1329,7 +1329,7 @@ Public Class Document
             Dim ihistoryType As Short = CShort(CInt(PreferencesPrint.GetValue("CreateHistory.Activity")))
 
             ' Both Nothing and an empty subject fall back to the subject the merge supplies.
-            If sEmailSubject Is Nothing Or sEmailSubject = String.Empty Then sEmailSubject = myMergeDocuments.Item(PreferencesPrint)
+            If sEmailSubject Is Nothing Or sEmailSubject = String.Empty Then sEmailSubject = myMergeDocuments.EmailSubjectLine(PreferencesPrint)
 
             Dim myAssemblyInfo As New Gallanex.Common.DocEngine.AssemblyInfo()
             ' Newer hosts send through Outlook with history off. Only the older path passes the

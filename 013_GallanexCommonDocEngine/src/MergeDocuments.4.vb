@@ -316,11 +316,12 @@ Partial Public Class MergeDocuments
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
                     Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
-                    ' As in the contact overload, a failing lookup is swallowed per field instead
-                    ' of emptying the whole result.
+                    ' As in the contact overload, a failing lookup merges as EmptyReturnString
+                    ' instead of emptying the whole result.
                     Try
                         If Not strFieldName.Contains("/") Then RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, Gallanex.Common.Classes.Activities.GetTableValue(HostFramework, strFieldName, cActivity, String.Empty))
                     Catch ex As Exception
+                        RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, EmptyReturnString)
                     End Try
                 Else
                     Exit While
@@ -358,11 +359,12 @@ Partial Public Class MergeDocuments
                         strFieldName.ToUpper = "CONTACTID" Then
                         RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, cContact.ID.ToString)
                     Else
-                        ' A lookup that throws is swallowed here so it does not reach the outer
-                        ' handler, which would discard the whole text and return String.Empty.
+                        ' A lookup that throws (an unknown field) merges as EmptyReturnString, so it
+                        ' does not reach the outer handler, which would discard the whole text.
                         Try
                             If Not strFieldName.Contains("/") Then RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, Gallanex.Common.Classes.Contacts.GetTableValue(HostFramework, strFieldName, cContact, String.Empty, PreferencesDataSet))
                         Catch ex As Exception
+                            RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, EmptyReturnString)
                         End Try
                     End If
 

@@ -88,7 +88,7 @@ Partial Public Class frmDialogPrintEntity
                     ' The "Email.Template" key is read back by the action handler to label this
                     ' button, so both must use the same key.
                     PreferencesPrint.SetValue("Email.Template", OpenFileDialog1.FileName)
-                    btnSelectEmailTemplate.Text = "Email Body : " & JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
+                    btnSelectEmailTemplate.Text = "Email Body : " & Computer.JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
                     ' This keeps the chosen file's folder with a trailing backslash. For example,
                     ' "C:\Docs\body.doc" gives "C:\Docs\".
                     OpenFileDialog1.InitialDirectory = OpenFileDialog1.FileName.Substring(0, OpenFileDialog1.FileName.LastIndexOf("\")) & "\"
@@ -96,7 +96,7 @@ Partial Public Class frmDialogPrintEntity
             Else
                 'Remove signature file
                 PreferencesPrint.SetValue("Email.Template", "")
-                btnSelectEmailTemplate.Text = "Email Body : " & JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
+                btnSelectEmailTemplate.Text = "Email Body : " & Computer.JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
             End If
         End If
     End Sub
@@ -113,7 +113,7 @@ Partial Public Class frmDialogPrintEntity
 
         If cboDocumentAction.SelectedIndex = 2 Then
             'DocumentRouting - Email - Outlook
-            btnSelectEmailTemplate.Text = "Email Body : " & JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
+            btnSelectEmailTemplate.Text = "Email Body : " & Computer.JustFileNameNoExt(PreferencesPrint.GetValue("Email.Template"))
             btnSelectEmailTemplate.Enabled = True
             chkPreviewEmail.Visible = True
         ElseIf cboDocumentAction.SelectedIndex = 3 Then
@@ -427,7 +427,7 @@ Partial Public Class frmDialogPrintEntity
                 For Each row As DataRow In extDS.Rows
                     ' Only the first matching row is updated. With the default Option Compare
                     ' Binary, this comparison is case-sensitive.
-                    If row.Item("ReportName") = JustFileNameNoExt(OpenFileDialog1.FileName) Then
+                    If row.Item("ReportName") = Computer.JustFileNameNoExt(OpenFileDialog1.FileName) Then
                         row.Item("AccessInContacts") = "TRUE"
                         Exit For
                     End If
@@ -472,7 +472,7 @@ Partial Public Class frmDialogPrintEntity
                 ' The copy is always named with a .doc extension, whatever the source was. For
                 ' example "Letter.rtf" becomes "Letter.doc". Two sources that differ only by
                 ' extension, such as "Letter.rtf" and "Letter.tpl", overwrite each other.
-                Dim NewFileName As String = JustFileNameNoExt(OpenFileDialog1.FileName) & ".doc"
+                Dim NewFileName As String = Computer.JustFileNameNoExt(OpenFileDialog1.FileName) & ".doc"
                 Dim PathTemplateLocal As String = String.Empty
                 If Preferences.SharedPreferences Then
                     PathTemplateLocal = PreferencesEntity.PreferenceFolderShared

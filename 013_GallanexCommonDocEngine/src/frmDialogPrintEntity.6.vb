@@ -20,7 +20,7 @@ Partial Public Class frmDialogPrintEntity
     End Sub
 
     Private Sub uiBtnOptions_Click(sender As Object, e As EventArgs) Handles uiBtnOptions.Click
-        Dim _Frm As New frmDialogPrintEntityOptions(Me.HostApplication, Me.HostFramework, Me.CurrentContact, Me.Preferences, Me.PreferencesPrint, Me.PreferencesEntity, Me.HostTableName, Me.EntityManager, 0)
+        Dim _Frm As New frmDialogPrintEntityOptions(Me.HostFramework, Me.PreferencesPrint)
         _Frm.ShowDialog()
 
         'update no matter if the user cancels

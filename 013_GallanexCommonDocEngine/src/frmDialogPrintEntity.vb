@@ -43,6 +43,7 @@ Partial Public Class frmDialogPrintEntity
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
+    Private AssemblyInfo As New AssemblyInfo
 
     ''' <summary>
     ''' Controls are declared WithEvents so that Handles clauses can bind to them. Assigning a

@@ -161,7 +161,7 @@ Partial Public Class frmDialogPrintEntityDocName
     '''   Populate the Activity fields
     ''' </summary>
     Public Sub PopulateActivityFields()
-        Dim oAF As Activities.ActivityFieldDescriptor
+        Dim oAF As Act.Framework.Activities.ActivityFieldDescriptor
         Dim aDF As DBFieldDescriptor()
 
         Try
@@ -255,13 +255,13 @@ Partial Public Class frmDialogPrintEntityDocName
             Me.lstFields.DataSource = Nothing
             If sEntityname IsNot Nothing Then
 
-                oCED = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sEntityname)
+                oCED = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sEntityname)
 
                 If oCED Is Nothing Then
                     ' Retry without the "CUSTOM " prefix. The caller passes the name already
                     ' upper-cased, so "CUSTOM WIDGET" becomes "WIDGET". If neither lookup finds a
                     ' descriptor, the field list stays empty.
-                    oCED = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sEntityname.ToUpper.Replace("CUSTOM ", ""))
+                    oCED = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sEntityname.ToUpper.Replace("CUSTOM ", ""))
                 End If
                 If oCED IsNot Nothing Then
                     Dim oCEDM As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oCED)

@@ -179,7 +179,7 @@ Public Class frmDialogPrintv12
 
             If PreferencesPrint.GetValue("Print.DocumentNameWithDate") = "FALSE" Then
                 ' With the date option off, the name ignores the selected template.
-                Return StripInvalidCharacters(gDocumentSubject)
+                Return Gallanex.Common.Utilities.Strings.StripInvalidCharacters(gDocumentSubject)
             End If
 
             ' With the date option on and no template selected, the function returns Nothing, so
@@ -195,7 +195,7 @@ Public Class frmDialogPrintv12
                 ' Example with the date option on: subject "Renewal" and template "Craft
                 ' Quote.DOC" give "Renewal (year-MM-dd) Quote". The 6-character "Craft " prefix is
                 ' dropped.
-                sNewDocumentName = String.Format("{0} ({1}) {2}", StripInvalidCharacters(gDocumentSubject), Format(Now, "yyy-MM-dd"), strFileName)
+                sNewDocumentName = String.Format("{0} ({1}) {2}", Gallanex.Common.Utilities.Strings.StripInvalidCharacters(gDocumentSubject), Format(Now, "yyy-MM-dd"), strFileName)
                 Return sNewDocumentName
             End If
         Catch ex As Exception

@@ -2,7 +2,6 @@ Imports Act.UI
 Imports Act.Framework
 Imports Gallanex.Common.Views
 Imports Gallanex.Common.Utilities
-Imports Gallanex.Common.Utilities.LogError
 Imports Gallanex.Common.GridEx.GridExFunctions
 Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
@@ -93,7 +92,7 @@ Public Class usrViewReports
                 CurrentDatabase = HostFramework.CurrentDatabase
             End If
 
-            Preferences = New Preferences_View(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\Gallanex.Views.ReportRuntime\", LoginPath, CurrentDatabase, "RuntimeReports", False, String.Empty)
+            Preferences = New Gallanex.Common.Classes.Preferences_View(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\Gallanex.Views.ReportRuntime\", LoginPath, CurrentDatabase, "RuntimeReports", False, String.Empty)
             If Preferences.GetValue("UseCategory") = "TRUE" Then
                 GridExReports.RootTable.Columns("Category").Visible = True
                 GridExReports.RootTable.Groups.Add(GridExReports.RootTable.Columns("Category"))
@@ -129,7 +128,7 @@ Public Class usrViewReports
 
         Try
             'Return the current My record as a datatable
-            CurrentMyRecordTable = Gallanex.Common.Reporting.Data.GetMyRecordAsDataAble(HostFramework.CurrentACTOLEDB2)
+            CurrentMyRecordTable = Gallanex.Common.Reporting.Data.GetMyRecordAsDataAble(HostFramework.CurrentACTOLEDB2, HostFramework.CurrentDatabase)
 
             Using oConn As New OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2)
                 Dim UserListDT As New DataTable
@@ -144,7 +143,7 @@ Public Class usrViewReports
             If CurrentUserCount = 1 Then
                 CurrentSecurityRole = Gallanex.Common.Reporting.Data.SecurityRoles.Administrator
             Else
-                CurrentSecurityRole = Gallanex.Common.Reporting.Data.GetMyRecordRole(HostFramework.CurrentACTOLEDB2)
+                CurrentSecurityRole = Gallanex.Common.Reporting.Data.GetMyRecordRole(HostFramework.CurrentACTOLEDB2, HostFramework.CurrentDatabase)
             End If
 
         Catch ex As Exception

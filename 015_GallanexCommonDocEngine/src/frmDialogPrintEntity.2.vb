@@ -42,10 +42,10 @@ Partial Public Class frmDialogPrintEntity
 
     Public ReadOnly Property ActionAfter() As String
         Get
-            ' If cboAfter has no SelectedItem, calling ToString on Nothing raises a
+            ' If cboDocumentAction has no SelectedItem, calling ToString on Nothing raises a
             ' NullReferenceException. Read this only once an after-action has been chosen. The
             ' value is the item's ToString text.
-            Return cboAfter.SelectedItem.ToString
+            Return cboDocumentAction.SelectedItem.ToString
         End Get
     End Property
 
@@ -62,9 +62,9 @@ Partial Public Class frmDialogPrintEntity
 
     Public ReadOnly Property ActionBefore() As String
         Get
-            ' Same rule as ActionAfter: cboBefore must have a selected item, or ToString on
+            ' Same rule as ActionAfter: cboDocumentType must have a selected item, or ToString on
             ' Nothing throws.
-            Return cboBefore.SelectedItem.ToString
+            Return cboDocumentType.SelectedItem.ToString
         End Get
     End Property
 

@@ -369,15 +369,15 @@ Partial Public Class frmDialogPrintEntity
 
             ' An empty saved value falls back to the default choice.
             If PreferencesEntity.GetValue("Document.Entity.BeforeAttach") <> String.Empty Then
-                cboBefore.SelectedValue = PreferencesEntity.GetValue("Document.Entity.BeforeAttach")
+                cboDocumentType.SelectedValue = PreferencesEntity.GetValue("Document.Entity.BeforeAttach")
             Else
-                cboBefore.SelectedValue = "No Conversion"
+                cboDocumentType.SelectedValue = "No Conversion"
             End If
 
             If PreferencesEntity.GetValue("Document.Entity.AfterAttach") <> String.Empty Then
-                Me.cboAfter.SelectedValue = Me.PreferencesEntity.GetValue("Document.Entity.AfterAttach")
+                Me.cboDocumentAction.SelectedValue = Me.PreferencesEntity.GetValue("Document.Entity.AfterAttach")
             Else
-                Me.cboAfter.SelectedValue = "Open document"
+                Me.cboDocumentAction.SelectedValue = "Open document"
             End If
 
 

@@ -14,6 +14,7 @@ Imports Act.UI
 Imports Act.Framework
 
 Imports Gallanex.Common.Utilities
+Imports Objects = Gallanex.Common.Classes.Objects
 
 
 #End Region
@@ -483,7 +484,7 @@ Partial Public Class frmGridExDesigner
             UiCboDisplayChildren.Items.Add(New Objects.ObjectNamed("", "(none)"))
 
             'add custom views
-            Dim oDR As Data.DataRow
+            Dim oDR As System.Data.DataRow
             For Each oDR In oDSEntities.Tables("CustomViews").Rows
                 If Not EntityManager Is Nothing Then
                     ' A custom view never lists the current entity as its own parent or child;

@@ -54,7 +54,6 @@ Partial Public Class frmGridExDesigner
     Private Property oDSSubItems() As DataSet
     Private Property oDSEntities() As DataSet
 
-    Private Property GridEx() As Janus.Windows.GridEX.GridEX
     Private Property IncludeCustomFields() As Boolean
     Private Property IncludeWebServices() As Boolean
 
@@ -79,8 +78,6 @@ Partial Public Class frmGridExDesigner
             _EntityName = value
         End Set
     End Property
-
-    Private Property EntityManager() As Act.Framework.CustomEntities.CustomSubEntityManager(Of Classes.CustomSubEntityGallanex)
 
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lbAvail As Classes.CustomControls.ListBoxGallanex

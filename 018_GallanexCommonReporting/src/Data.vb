@@ -33,6 +33,7 @@ Public Class Data
         Standard = 3
         Manager = 4
         Administrator = 5
+        Owner = 6
     End Enum
 
     Public Shared Function IsMemoField(ByVal CurrentConnectionString As String, ByVal CurrentDatabase As String, ByVal QueryTableName As String, ByVal sColumnName As String) As Boolean

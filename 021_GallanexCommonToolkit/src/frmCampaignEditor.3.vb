@@ -184,7 +184,7 @@ Partial Public Class frmCampaignEditor
             Me.cboStage.Items.Clear()
 
             If Not Me.cboProcess.SelectedItem Is Nothing Then
-                For Each _stage As Opportunities.Stage In Me.cboProcess.SelectedItem.Value
+                For Each _stage As Act.Framework.Opportunities.Stage In Me.cboProcess.SelectedItem.Value
                     Me.cboStage.Items.Add(_stage)
                 Next
 
@@ -202,7 +202,7 @@ Partial Public Class frmCampaignEditor
             Me.cboHistoryResults.Items.Clear()
 
             If Not Me.cboHistoryTypes.SelectedItem Is Nothing Then
-                For Each _ht As Histories.HistoryType In _
+                For Each _ht As Act.Framework.Histories.HistoryType In _
                     HostFramework.Histories.GetHistoryTypes(HostFramework.Activities.GetActivityType(Me.cboHistoryTypes.SelectedItem.Value))
 
                     Me.cboHistoryResults.Items.Add(_ht.Name)

@@ -300,7 +300,7 @@ Partial Public Class frmCampaignEditor
             ' and 0 recipients gives 0 days. A daily limit of 0 makes the integer conversion
             ' throw, so the label keeps its previous text.
             If Not numAutoSendCount.Value = "" Then
-                Dim totday As Integer = Math.Ceiling(tot / Convert.ToInt32(numAutoSendCount.Value))
+                Dim totday As Integer = System.Math.Ceiling(tot / Convert.ToInt32(numAutoSendCount.Value))
                 ' Only exactly one day uses the singular form.
                 If totday = 1 Then
                     lblDailySentText.Text = totday.ToString("n0") & " day"

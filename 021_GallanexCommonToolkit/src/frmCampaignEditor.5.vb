@@ -58,7 +58,7 @@ Partial Public Class frmCampaignEditor
     End Sub
 
     Private Sub btnLinkWP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        InsertLink(True)
+        InsertPageLink(True)
     End Sub
 
     Private Sub btnLinkGeneric_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -333,7 +333,7 @@ Partial Public Class frmCampaignEditor
         ' argument.
         myStartInfo.Arguments = """" & ArgumentString & """"
         Try
-            Using myProcess As Process = System.Diagnostics.Process.Start(myStartInfo)
+            Using myProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(myStartInfo)
                 myProcess.WaitForExit()
             End Using
         Catch

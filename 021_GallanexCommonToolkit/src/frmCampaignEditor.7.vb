@@ -339,7 +339,7 @@ Partial Public Class frmCampaignEditor
 
 
     Private Sub btnInsertLink_Click(sender As Object, e As EventArgs)
-        InsertLink(True)
+        InsertPageLink(True)
     End Sub
 
     Private Sub InsertPageLink(lWP As Boolean)

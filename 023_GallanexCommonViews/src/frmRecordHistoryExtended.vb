@@ -568,7 +568,7 @@ Public Class frmRecordHistoryExtended
                     ' Rounds up to the next multiple of numRoundTime minutes. Example: 22.3 min
                     ' with step 15 gives Ceiling(1.487) = 2, so 30 min. Exact multiples stay as
                     ' they are. Without rounding, seconds are kept.
-                    nRoundedH = Math.Ceiling(nRoundedH / CDbl(numRoundTime)) * CDbl(numRoundTime)
+                    nRoundedH = System.Math.Ceiling(nRoundedH / CDbl(numRoundTime)) * CDbl(numRoundTime)
                     TotalTimeSpan = New TimeSpan(0, 0, CInt(nRoundedH), 0, 0)
                 End If
 
@@ -814,7 +814,7 @@ Public Class frmRecordHistoryExtended
         Try
             Dim oSortFiled1 As Act.Framework.Contacts.ContactFieldDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.LASTNAME", True)
             Dim oSortFiled2 As Act.Framework.Contacts.ContactFieldDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
-            Dim oSortCriteria() As Act.Shared.Collections.SortCriteria = {New Act.Shared.Collections.SortCriteria(CType(oSortFiled1, ComponentModel.PropertyDescriptor), ComponentModel.ListSortDirection.Ascending), New Act.Shared.Collections.SortCriteria(CType(oSortFiled2, ComponentModel.PropertyDescriptor), ComponentModel.ListSortDirection.Ascending)}
+            Dim oSortCriteria() As Act.Shared.Collections.SortCriteria = {New Act.Shared.Collections.SortCriteria(CType(oSortFiled1, System.ComponentModel.PropertyDescriptor), System.ComponentModel.ListSortDirection.Ascending), New Act.Shared.Collections.SortCriteria(CType(oSortFiled2, System.ComponentModel.PropertyDescriptor), System.ComponentModel.ListSortDirection.Ascending)}
 
             ' If the picker is cancelled, the current contact list is kept.
             Dim oContactForm As New ContactPickerDialog(Me.HostApplication, HostFramework.Contacts.GetContacts(oSortCriteria), cContactList)

@@ -165,7 +165,7 @@ Partial Public Class usrAboutCalendar
             cboProjectCustomTable.Items.Clear()
             ' Items are added before Sorted is set; setting it afterwards sorts those existing
             ' items by their DisplayName.
-            For Each objColumnName As Object In Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False)
+            For Each objColumnName As Object In Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False, False)
                 cboProjectCustomTable.Items.Add(objColumnName)
             Next
             cboProjectCustomTable.DisplayMember = "DisplayName"

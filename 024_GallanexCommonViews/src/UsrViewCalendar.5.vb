@@ -438,7 +438,7 @@ Partial Class UsrViewCalendar 'part 13
                                     Schedule1.SetDateBackColor(highStart, Color.FromName(sHoldayColor))
                                     ScheduleDayView.SetDateBackColor(highStart, Color.FromName(sHoldayColor))
 
-                                    Dim wexp As New WorkingHourException With {.DateRange = New Janus.Windows.TimeLine.DateRange(highStart, highEnd)}
+                                    Dim wexp As New Janus.Windows.TimeLine.WorkingHourException With {.DateRange = New Janus.Windows.TimeLine.DateRange(highStart, highEnd)}
 
                                     wexp.HourRange.FormatStyle.BackColor = Color.FromName(sHoldayColor)
 

@@ -122,16 +122,16 @@ Partial Public Class UsrViewOpportunityList
 
             If Allow = "TRUE" Then
                 Me.usrGridExOpps.GridEX_Opps.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.True
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColor = Color.White
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColorGradient = Color.White
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColor = System.Drawing.Color.White
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColorGradient = System.Drawing.Color.White
                 Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackgroundGradientMode = Janus.Windows.GridEX.BackgroundGradientMode.Vertical
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.ForeColor = Color.FromArgb(0, 0, 0)
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.ForeColor = System.Drawing.Color.FromArgb(0, 0, 0)
             Else
                 Me.usrGridExOpps.GridEX_Opps.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.False
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColor = Color.FromArgb(200, 235, 252)
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColorGradient = Color.FromArgb(193, 219, 252)
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColor = System.Drawing.Color.FromArgb(200, 235, 252)
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackColorGradient = System.Drawing.Color.FromArgb(193, 219, 252)
                 Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.BackgroundGradientMode = Janus.Windows.GridEX.BackgroundGradientMode.Vertical
-                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.ForeColor = Color.FromArgb(0, 0, 0)
+                Me.usrGridExOpps.GridEX_Opps.FocusCellFormatStyle.ForeColor = System.Drawing.Color.FromArgb(0, 0, 0)
             End If
 
             ' The focus-cell styling above is applied even when there is no host or no logon. Only
@@ -194,11 +194,11 @@ Partial Public Class UsrViewOpportunityList
                 ' The list box holds layout names without extension, so ".Layout" is appended to
                 ' form the file name. For example, "Pipeline" becomes "Pipeline.Layout".
                 Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString) = oForm.ListBox1.SelectedItem & ".Layout"
-                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY)
+                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY, Nothing)
                 ' Persisted so the chosen layout is loaded again next time.
                 Me.PreferencesOLP.SetValue("CurrentLayout", Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString))
             Else
-                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY)
+                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY, Nothing)
             End If
             ' Every load, OK or cancel, returns the grid to read-only, then reloads the filter
             ' editor and the list for the loaded columns.
@@ -304,7 +304,7 @@ Partial Public Class UsrViewOpportunityList
         Try
             ' A single-opportunity print always uses the opportunity name as the document name; no
             ' numbering is offered.
-            Gallanex.Common.DocEngine.Document.OpportunityPrint(HostApplication, HostFramework, Opportunity, Opportunity.Name, Preferences)
+            Gallanex.Common.DocEngine.Document.OpportunityPrint(HostApplication, HostFramework, Opportunity, Opportunity.Name, Preferences, New Gallanex.Common.DocEngine.PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V5\\Gallanex.Common.DocEngine\"))
 
         Catch ex As Exception
             LogError.Write(ex, "OpenDialogPrint") : Exit Sub
@@ -382,7 +382,7 @@ Partial Public Class UsrViewOpportunityList
                         End If
 
                         If lCreate Then
-                            Gallanex.Common.DocEngine.Document.OpportunityPrint(HostApplication, HostFramework, Opportunity, cName, Me.PreferencesOLP)
+                            Gallanex.Common.DocEngine.Document.OpportunityPrint(HostApplication, HostFramework, Opportunity, cName, Me.PreferencesOLP, New Gallanex.Common.DocEngine.PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V5\\Gallanex.Common.DocEngine\"))
                         End If
                     Else
                         If Me.usrGridExOpps.GridEX_Opps.SelectedItems.Count = 0 Then
@@ -428,7 +428,7 @@ Partial Public Class UsrViewOpportunityList
             Dim oForm As New frmSelectColumnsParentChild(Me.HostApplication, Me.HostFramework, Me, Me.PreferencesOLP)
             ' Any result other than Cancel reloads the layout file and refreshes the list.
             If Not oForm.ShowDialog(Me.usrGridExOpps.GridEX_Opps, Me.ParentForm) = Windows.Forms.DialogResult.Cancel Then
-                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY)
+                GridExLoadLayouts(Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.PreferencesOLP.AppLayoutFolder & Me.PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, Me.HostFramework, GetDataMembersColorRule, ACTData.ACTTableName.ACT_OPPORTUNITY, Nothing)
                 Me.usrGridExOpps.GridEXAddHandlers()
                 RefreshOpportunityListPlus()
             Else
@@ -462,8 +462,8 @@ Partial Public Class UsrViewOpportunityList
     Public Sub GridExShowGroupBy()
         Dim bPullProductFields As Boolean = IIf(Me.PreferencesOLP.GetValue("PullProductFields") = "TRUE", True, False)
         Dim cDisplayProductField As String = Me.PreferencesOLP.GetValue("DisplayProductFields").ToString.ToUpper
-        Dim oForm As New frmGroupBy("TBL_OPPORTUNITY", bPullProductFields, cDisplayProductField)
-        oForm.ShowDialog(Me.usrGridExOpps.GridEX_Opps, Me.ParentForm)
+        Dim oForm As New frmGroupBy(Me.usrGridExOpps.GridEX_Opps)
+        oForm.ShowDialog(Me.ParentForm)
     End Sub
 
 #End Region

@@ -296,7 +296,7 @@ Partial Public Class UsrViewOpportunityList
 
     Private Sub QueryList()
 
-        Dim frmFilterManage_NEW As New Gallanex.Common.GridEx.frmFilterManage(uiPanelFilter, usrGridExOpps.GridEX_Opps)
+        Dim frmFilterManage_NEW As New Gallanex.Common.GridEx.frmFilterManage(usrGridExOpps.GridEX_Opps)
         frmFilterManage_NEW.ShowDialog()
         Call SavePreferences()
 
@@ -304,7 +304,7 @@ Partial Public Class UsrViewOpportunityList
 
     Private Sub QueryManage()
 
-        Dim frmFilterManage_NEW As New Gallanex.Common.GridEx.frmFilterManage(uiPanelFilter, usrGridExOpps.GridEX_Opps)
+        Dim frmFilterManage_NEW As New Gallanex.Common.GridEx.frmFilterManage(usrGridExOpps.GridEX_Opps)
         frmFilterManage_NEW.ShowDialog()
         Call SavePreferences()
 
@@ -372,7 +372,7 @@ Partial Public Class UsrViewOpportunityList
                 usrGridExOpps.GridEX_Opps.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic
                 ' Colour and prompt are set only when switching the filter row on. The layout is
                 ' saved after either switch.
-                usrGridExOpps.GridEX_Opps.FilterRowFormatStyle.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+                usrGridExOpps.GridEX_Opps.FilterRowFormatStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                 usrGridExOpps.GridEX_Opps.BuiltInTexts(Janus.Windows.GridEX.GridEXBuiltInText.FilterRowInputPrompt) = "Enter lookup text on this line, then hit the 'Enter' key"
             End If
             Call GridExFunctions.GridExSaveLayouts(PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameCurrentLayout(EntityViewMode.ToString), usrGridExOpps.GridEX_Opps)
@@ -418,7 +418,7 @@ Partial Public Class UsrViewOpportunityList
                     usrGridExOpps.GridEX_Opps.FilterMode = Janus.Windows.GridEX.FilterMode.None
                 Else
                     usrGridExOpps.GridEX_Opps.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic
-                    usrGridExOpps.GridEX_Opps.FilterRowFormatStyle.BackColor = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+                    usrGridExOpps.GridEX_Opps.FilterRowFormatStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
                     usrGridExOpps.GridEX_Opps.BuiltInTexts(Janus.Windows.GridEX.GridEXBuiltInText.FilterRowInputPrompt) = "Enter lookup text on this line, then hit the 'Enter' key"
                 End If
             End If

@@ -99,7 +99,7 @@ Partial Public Class UsrViewOpportunityList
                     ' name shown is the current layout file for the current EntityViewMode,
                     ' with folder and extension removed.
                     If Me.SavePreferences Then
-                        MessageBox.Show("The current column set named '" & JustFileNameNoExt(PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString)) & "' has been saved.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                        MessageBox.Show("The current column set named '" & Gallanex.Common.Utilities.Computer.JustFileNameNoExt(PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString)) & "' has been saved.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                     End If
 
 

@@ -334,7 +334,7 @@ Partial Public Class UsrViewOpportunityList
                                     Me.oProgressBar.Refresh()
                                 End If
 
-                                If CurrentPercentage < Math.Floor((RowIndex / Opportunities.Count) * 100) Then
+                                If CurrentPercentage < System.Math.Floor((RowIndex / Opportunities.Count) * 100) Then
                                     CurrentPercentage = (RowIndex / Opportunities.Count) * 100
                                     If Me.oProgressBar.Visible = True Then
                                         Me.oProgressBar.ProgressBar1.Value = RowIndex

@@ -130,7 +130,7 @@ Partial Public Class UsrViewOpportunityList
 
 
     Private Sub mnuFilterOpportunity_Click(sender As System.Object, e As Janus.Windows.UI.CommandBars.CommandEventArgs)
-        Dim thfilterManage As frmFilterManage = New frmFilterManage(uiPanelFilter, usrGridExOpps.GridEX_Opps)
+        Dim thfilterManage As frmFilterManage = New frmFilterManage(usrGridExOpps.GridEX_Opps)
         thfilterManage.ShowDialog()
         ' The layout and panel files are saved after the dialog closes so filter changes persist.
         ' The layout file is kept per EntityViewMode.
@@ -147,7 +147,7 @@ Partial Public Class UsrViewOpportunityList
 
     Private Sub mnuFilterManage_Click(sender As System.Object, e As Janus.Windows.UI.CommandBars.CommandEventArgs)
 
-        Dim thfilterManage As frmFilterManage = New frmFilterManage(uiPanelFilter, usrGridExOpps.GridEX_Opps)
+        Dim thfilterManage As frmFilterManage = New frmFilterManage(usrGridExOpps.GridEX_Opps)
         thfilterManage.ShowDialog()
         GridExFunctions.GridExSaveLayouts(PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameCurrentLayout(EntityViewMode.ToString), usrGridExOpps.GridEX_Opps)
         PanelSaveLayouts(PreferencesOLP.xmlFileNamePanelLayout, UiPanelManager1)
@@ -494,7 +494,7 @@ Partial Public Class UsrViewOpportunityList
             End If
 
         Catch ex As Exception
-            LogError.Write(MyBase.GetType.ToString, "Form_Activated", ex)
+            LogError.Write(ex, MyBase.GetType.ToString & ":Form_Activated")
         End Try
     End Sub
 
@@ -623,7 +623,7 @@ Partial Public Class UsrViewOpportunityList
         Try
             ' Uses the grid's current row, not the selection. The data row must have an
             ' OpportunityID column.
-            Classes.Opportunities.GotoOpportunityContact(HostFramework, usrGridExOpps.GridEX_Opps.GetRow(usrGridExOpps.GridEX_Opps.Row).DataRow.item("OpportunityID"))
+            Classes.Opportunities.GotoOpportunityContact(HostApplication, HostFramework, usrGridExOpps.GridEX_Opps.GetRow(usrGridExOpps.GridEX_Opps.Row).DataRow.item("OpportunityID"))
         Catch ex As Exception
             LogError.Write(ex, "GotoContact")
         End Try
@@ -636,15 +636,15 @@ Partial Public Class UsrViewOpportunityList
         ' With exactly one row selected, the same arguments as the "NO" answer below are passed,
         ' and no prompt is shown.
         If usrGridExOpps.GridEX_Opps.SelectedItems.Count = 1 Then
-            Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostFramework, True, usrGridExOpps.GridEX_Opps, True, False)
+            Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostApplication, HostFramework, True, usrGridExOpps.GridEX_Opps, True, False)
         Else
 
             ' YES looks up only the selected rows, and NO looks up all rows. For example, with 3
             ' rows selected, YES covers those 3.
             If MessageBox.Show("Create a lookup from the " & usrGridExOpps.GridEX_Opps.SelectedItems.Count.ToString & " selected rows?" & vbCr & vbCr & "Click 'YES' to lookup " & usrGridExOpps.GridEX_Opps.SelectedItems.Count.ToString & " selected rows only." & vbCr & "Click 'NO' to lookup ALL rows.", "Lookup", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
-                Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostFramework, True, usrGridExOpps.GridEX_Opps, False, False)
+                Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostApplication, HostFramework, True, usrGridExOpps.GridEX_Opps, False, False)
             Else
-                Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostFramework, True, usrGridExOpps.GridEX_Opps, True, False)
+                Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(HostApplication, HostFramework, True, usrGridExOpps.GridEX_Opps, True, False)
             End If
 
         End If

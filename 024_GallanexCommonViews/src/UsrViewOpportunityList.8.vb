@@ -12,7 +12,7 @@ Partial Public Class UsrViewOpportunityList
     ''' </summary>
     Private Sub CreateLookupReversed()
         If MessageBox.Show("Create a lookup on contacts excluding the " & Me.usrGridExOpps.GridEX_Opps.SelectedItems.Count.ToString & " selected rows?", "Lookup", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-            Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(Me.HostFramework, True, Me.usrGridExOpps.GridEX_Opps, False, True)
+            Gallanex.Common.Classes.Opportunities.CreateLookupGridEx(Me.HostApplication, Me.HostFramework, True, Me.usrGridExOpps.GridEX_Opps, False, True)
         Else
 
         End If

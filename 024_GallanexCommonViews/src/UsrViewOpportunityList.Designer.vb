@@ -9,19 +9,12 @@ Partial Class UsrViewOpportunityList
     Friend _EntityViewMode As Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode
     Friend _EntityTabMode As Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode
     Private MyHostApplication As Object
-    Private HostApplication As Act.UI.ActApplication
-    Private HostFramework As Act.Framework.ActFramework
-    Private PreferencesOLP As Gallanex.Common.Classes.Preferences_OpportunityList
     Friend PreferencesImpact As Gallanex.Common.Classes.Preferences_Impact
-    Friend oDSOpportunityID As Gallanex.Common.GridEx.Rules
-    Friend oDSTasksColorsRules As Gallanex.Common.GridEx.Rules
     Friend oDSOpportunityStatus As Gallanex.Common.GridEx.Rules
-    Friend oDSOpportunityProcess As Gallanex.Common.GridEx.Rules
     Friend oDSOpportunityProductList As Gallanex.Common.GridEx.Rules
     Friend oDSTasksDates As Gallanex.Common.GridEx.Rules
     Friend oDSTasksAvailUsers As Gallanex.Common.GridEx.Rules
     Friend oDSTasksOptions As Gallanex.Common.GridEx.Rules
-    Friend AryOpportunityColorRules As ArrayList
     Friend AryOpportuityStatus As ArrayList
     Friend AryOpportuityProductList As ArrayList
     Friend AryOpportunityDates As ArrayList
@@ -35,14 +28,10 @@ Partial Class UsrViewOpportunityList
     Friend FieldChooserY As Integer
     Friend NextNumberFormOpen As Boolean
     Friend LastRefreshDatTime As Date
-    Private NeedToRefreshAfterSelectingMultiples As Boolean
-    Friend usrGridExOpps As usrGridExOpps
-    Friend WithEvents usrProcessTreeView As TriStateTreeView
     Friend SkipRefresh As Boolean
     Friend ACTDatabaseOutOfSync As Boolean
     Friend WithEvents imgMenu As System.Windows.Forms.ImageList
     Friend WithEvents oDSOpportunities As System.Data.DataSet
-    Friend WithEvents Opportunities As System.Data.DataTable
     Friend WithEvents DataColumn As System.Data.DataColumn
     Friend WithEvents Products As System.Data.DataTable
     Friend WithEvents DataColumn159 As System.Data.DataColumn
@@ -135,10 +124,7 @@ Partial Class UsrViewOpportunityList
     Private WithEvents mnuACT_viewCardStyle As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuACT_viewToolbar As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuACT_viewFilterPanel As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuSelectAll As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuSelectNone As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuSelectMultiple As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuSelectorRefresh As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuChange As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuChangePriority As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuChangeType As Janus.Windows.UI.CommandBars.UICommand
@@ -148,8 +134,8 @@ Partial Class UsrViewOpportunityList
     Private WithEvents mnuSortAscending As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuColumnsBestFit As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuColumnsBestFitAll As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuColumnsAutoFit As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuColumnsFrozen As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsAutoFit As Janus.Windows.UI.CommandBars.UICommand
+    Friend WithEvents mnuColumnsFrozen As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuColumnEditDetails As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuCreateLookupReveresed As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuColumnsAddNew As Janus.Windows.UI.CommandBars.UICommand
@@ -221,7 +207,6 @@ Partial Class UsrViewOpportunityList
     Private WithEvents mnuAttachToGroups As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuAttachToProject As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuOpenParent As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents mnuSelectTeams As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuProductListFilter As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuProductListFilterName1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuProductListFilterItemNumber1 As Janus.Windows.UI.CommandBars.UICommand
@@ -230,7 +215,7 @@ Partial Class UsrViewOpportunityList
     Private WithEvents mnuCreateLookupReversed As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuDockedManager As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuNewOpp As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents ContextMenuACT As Janus.Windows.UI.CommandBars.UIContextMenu
+    Friend WithEvents ContextMenuACT As Janus.Windows.UI.CommandBars.UIContextMenu
     Private WithEvents mnuCloseMultiples2 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents Separator28 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents ACT_Goto_contact1 As Janus.Windows.UI.CommandBars.UICommand
@@ -241,14 +226,13 @@ Partial Class UsrViewOpportunityList
     Private WithEvents mnuACT_viewToolbar2 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents RESETPANELS3 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents Separator31 As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents ContextMenuDates As Janus.Windows.UI.CommandBars.UIContextMenu
     Private WithEvents mnuSelectAll1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuSelectNone1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents Separator32 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuSelectMultiple1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents Separator33 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuSelectorRefresh1 As Janus.Windows.UI.CommandBars.UICommand
-    Private WithEvents ContextMenuColumns As Janus.Windows.UI.CommandBars.UIContextMenu
+    Friend WithEvents ContextMenuColumns As Janus.Windows.UI.CommandBars.UIContextMenu
     Private WithEvents mnuSortAscending1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents mnuSortDescending1 As Janus.Windows.UI.CommandBars.UICommand
     Private WithEvents Separator34 As Janus.Windows.UI.CommandBars.UICommand
@@ -315,7 +299,6 @@ Partial Class UsrViewOpportunityList
     Friend WithEvents uiPanelProductList As Janus.Windows.UI.Dock.UIPanel
     Friend WithEvents uiPanelProductListContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
     Friend WithEvents GridEXProductList As Janus.Windows.GridEX.GridEX
-    Friend WithEvents Tasks As System.Data.DataTable
     Friend WithEvents DataColumn1 As System.Data.DataColumn
     Friend WithEvents DataColumn2 As System.Data.DataColumn
     Friend WithEvents DataColumn3 As System.Data.DataColumn
@@ -477,7 +460,6 @@ Partial Class UsrViewOpportunityList
     Friend WithEvents PanelRight As System.Windows.Forms.StatusBarPanel
     Friend WithEvents uiPanelProcess As Janus.Windows.UI.Dock.UIPanel
     Friend WithEvents uiPanelProcessContainer As Janus.Windows.UI.Dock.UIPanelInnerContainer
-    Friend WithEvents GridEXColorRules As Janus.Windows.GridEX.GridEX
     Friend WithEvents uiPanelOpportunities As System.Windows.Forms.Panel
 
 

@@ -96,9 +96,9 @@ Public Class frmLayoutsCVP
 
             ' No source picked or "BaseLayout" picked both start from the base layout file.
             If frmAddNewLayout.ComboBox1.SelectedItem = Nothing Or frmAddNewLayout.ComboBox1.SelectedItem = "BaseLayout" Then 'apply base layout'
-                Call GridExLoadLayouts(PreferencesCVP.PreferenceFolderShared + PreferencesCVP.xmlFileNameBaseLayout, String.Empty, mGrid, usrViewCalendar.HostFramework, Nothing, ACTTableName.Job)
+                Call GridExLoadLayouts(PreferencesCVP.PreferenceFolderShared + PreferencesCVP.xmlFileNameBaseLayout, String.Empty, mGrid, usrViewCalendar.HostFramework, Nothing, ACTTableName.Job, Nothing)
             Else
-                Call GridExLoadLayouts(PreferencesCVP.PreferenceFolderShared + frmAddNewLayout.ComboBox1.SelectedItem + ".Layout", String.Empty, mGrid, usrViewCalendar.HostFramework, String.Empty, ACTTableName.Job)
+                Call GridExLoadLayouts(PreferencesCVP.PreferenceFolderShared + frmAddNewLayout.ComboBox1.SelectedItem + ".Layout", String.Empty, mGrid, usrViewCalendar.HostFramework, String.Empty, ACTTableName.Job, Nothing)
             End If
             ' These are set after the load and before the save, so the new file carries them.
             mGrid.ScrollBars = mGrid_ScrollBars

@@ -314,7 +314,7 @@ Partial Public Class usrAboutCalendar
             Dim lOK As Boolean
 
             ' Preferences are written only when the required project tables report as installed.
-            lOK = CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, PreferencesToolkit, oDSSubEntities, True, True)
+            lOK = CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, PreferencesToolkit, PreferencesToolkit.LoadModulesDataSet(HostFramework), True, True)
 
             If lOK Then
 

@@ -222,7 +222,7 @@ Public Class usrAboutTasks
   Private Sub PopulateDropDownCustomTable()
     Try
       ' Items are the descriptor objects themselves; DisplayMember only controls the text shown.
-      For Each objCustomEntityDescriptor As Object In CType(Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False), List(Of Object))
+      For Each objCustomEntityDescriptor As Object In CType(Classes.CustomSubEntity.GetCustomSubEntities(HostFramework, False, False), List(Of Object))
         Me.cboProjectCustomTable.Items.Add(objCustomEntityDescriptor)
       Next
       cboProjectCustomTable.DisplayMember = "DisplayName"
@@ -674,7 +674,7 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
 
       ' On success, the project switch, the "PROJECTS" table and its "Project Name" field are set
       ' for the current database before reloading.
-      If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, PreferencesToolkit, Me.oDSSubEntities, True, True) Then
+      If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, PreferencesToolkit, PreferencesToolkit.LoadModulesDataSet(HostFramework), True, True) Then
         PreferencesTaskList.SetValue("Project.Switch", "TRUE")
         PreferencesTaskList.SetValue(HostFramework.CurrentDatabase & ".Project.CustomTable", "PROJECTS") 'This needs to go to a central custom-table preferences pool. If this goes there, then all custom tables will inherit this value.
         PreferencesTaskList.SetValue(HostFramework.CurrentDatabase & ".Project.ProjectName.Field", "Project Name")

@@ -602,7 +602,7 @@ Public Class usrGridExOpps
                 ' shell as a mailto: link.
                 If ActEnvironment.CanEmail = True Then
                     oOpportunity = Gallanex.Common.Classes.Opportunities.GetOpportunityByGuid(Me.HostFramework, sender.GetRow(sender.row).datarow.item("OPPORTUNITY OpportunityID"))
-                    cContact = Gallanex.Common.Classes.Opportunities.GetOpportunityContact(Me.HostFramework, oOpportunity, True)
+                    cContact = Gallanex.Common.Classes.Opportunities.GetOpportunityContact(Me.HostApplication, Me.HostFramework, oOpportunity, True)
                     CreateEmailDraft(cContact)
                 Else
                     strLink = "mailto:" & strLink
@@ -620,7 +620,7 @@ Public Class usrGridExOpps
                 If oOpportunities.Count = 0 Then
                     MessageBox.Show("Could not find opportunity." & Chr(13) & "It may have been removed or cleared.", "Impact - Opportunity Plus", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Else
-                    oContacts = Gallanex.Common.Classes.Opportunities.GetOpportunityContacts(Me.HostFramework, oOpportunities.Item(0), True)
+                    oContacts = Gallanex.Common.Classes.Opportunities.GetOpportunityContacts(Me.HostApplication, Me.HostFramework, oOpportunities.Item(0), True)
                 End If
 
                 Exit Sub
@@ -628,19 +628,19 @@ Public Class usrGridExOpps
 
             If e.Column.DataMember.ToString = "AssociatedGroups" Then
                 oOpportunity = Gallanex.Common.Classes.Opportunities.GetOpportunityByGuid(Me.HostFramework, sender.GetRow(sender.row).datarow.item("OPPORTUNITY OpportunityID"))
-                Gallanex.Common.Classes.Opportunities.GetOpportunityGroups(Me.HostFramework, oOpportunity, True)
+                Gallanex.Common.Classes.Opportunities.GetOpportunityGroups(Me.HostApplication, Me.HostFramework, oOpportunity, True)
                 Exit Sub
             End If
 
             If e.Column.DataMember.ToString = "AssociatedCompanies" Then
                 oOpportunity = Gallanex.Common.Classes.Opportunities.GetOpportunityByGuid(Me.HostFramework, sender.GetRow(sender.row).datarow.item("OPPORTUNITY OpportunityID"))
-                Gallanex.Common.Classes.Opportunities.GetOpportunityCompanies(Me.HostFramework, oOpportunity, True)
+                Gallanex.Common.Classes.Opportunities.GetOpportunityCompanies(Me.HostApplication, Me.HostFramework, oOpportunity, True)
                 Exit Sub
             End If
 
             If e.Column.DataMember.ToString.ToUpper = "OPPORTUNITY COMPANY" Then
                 oOpportunity = Gallanex.Common.Classes.Opportunities.GetOpportunityByGuid(Me.HostFramework, sender.GetRow(sender.row).datarow.item("OPPORTUNITY OpportunityID"))
-                Gallanex.Common.Classes.Opportunities.GetOpportunityContactCompanies(Me.HostFramework, oOpportunity, True)
+                Gallanex.Common.Classes.Opportunities.GetOpportunityContactCompanies(Me.HostApplication, Me.HostFramework, oOpportunity, True)
                 Exit Sub
             End If
 
@@ -722,7 +722,7 @@ Public Class usrGridExOpps
                     Dim od As GridEXValueListItemCollection = e.Column.ValueList
                     od.Clear()
                     Dim i As Integer = 1
-                    For Each u As Users.User In HostFramework.Users.Users
+                    For Each u As Act.Framework.Users.User In HostFramework.Users.Users
 
                         od.Add(New GridEXValueListItem(i, u.DisplayName))
                         i += 1
@@ -895,7 +895,7 @@ Public Class usrGridExOpps
 
 
                 Case "MANAGERUSERNAME"
-                    For Each us As Users.User In HostFramework.Users.Users
+                    For Each us As Act.Framework.Users.User In HostFramework.Users.Users
                         If us.DisplayName = Me.GridEX_Opps.GetRow(Me.GridEX_Opps.Row).Cells(e.Column).Text Then
                             uoOpportunity.SetRecordManager(us)
                             Exit For

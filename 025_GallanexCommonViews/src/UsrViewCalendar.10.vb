@@ -324,7 +324,7 @@ Partial Public Class UsrViewCalendar
             ' Comparing a Date to Nothing tests for Date.MinValue, which is treated here as no day
             ' under the cursor.
             If dayOfMonth <> Nothing Then
-                Dim whexDay = New WorkingHourException(dayOfMonth)
+                Dim whexDay = New Janus.Windows.Schedule.WorkingHourException(dayOfMonth)
                 whexDay.HourRange.FormatStyle.BackColor = SystemColors.Highlight
                 calendar1.WorkingHourSchema.Exceptions.Add(whexDay)
             End If

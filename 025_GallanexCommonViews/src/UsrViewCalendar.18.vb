@@ -88,7 +88,7 @@ Partial Public Class UsrViewCalendar
                             Exit Select
                         End If
 
-                        CustomSubEntityRelations.OpenParent(HostApplication, HostFramework, EntityManagerProject, ScheduleView.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode, LocalFileName)
+                        CustomSubEntityRelations.OpenParent(HostApplication, HostFramework, EntityManagerProject, EntityManagerRelation, ScheduleView.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode, LocalFileName)
 
                         Me.AddHostAppplicationHandlers()
                     End If

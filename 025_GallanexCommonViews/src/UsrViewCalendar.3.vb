@@ -199,7 +199,7 @@ Partial Public Class UsrViewCalendar
          uiPanelGridExTasksContainer.Controls.Add(usrViewTaskList)
          usrViewTaskList.Dock = DockStyle.Fill
          ' Keeps the selected task row drawn as selected when focus moves to the schedule.
-         usrViewTaskList.usrGridEXActivities.GridExActivities.HideSelection = TriState.False
+         usrViewTaskList.usrGridEXActivities.GridExActivities.HideSelection = Janus.Windows.GridEX.TriState.False
 
          ' Only these seven columns stay visible. Every other column is forced hidden whatever
          ' layout the task list arrived with.

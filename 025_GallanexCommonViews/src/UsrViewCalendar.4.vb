@@ -450,7 +450,7 @@ Partial Public Class UsrViewCalendar
 
             Dim ds As DataSet
 
-            ds = getSQLDataSet(HostFramework, EntityDataMode, CadenaWhereSchedule)
+            ds = SQL.getSQLDataSet(HostFramework, EntityDataMode, CadenaWhereSchedule)
 
             Dim IDsArray(0 To ds.Tables(0).Rows.Count + EntityList.Count) As Guid
 
@@ -488,7 +488,7 @@ Partial Public Class UsrViewCalendar
 
             Dim ds As DataSet
 
-            ds = getSQLDataSet(HostFramework, EntityDataMode, CadenaWhereSchedule)
+            ds = SQL.getSQLDataSet(HostFramework, EntityDataMode, CadenaWhereSchedule)
 
             Dim IDsArray(0 To ds.Tables(0).Rows.Count) As Guid
 

@@ -1,16 +1,12 @@
 Option Strict Off
 
-Imports System.IO
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Utilities
-Imports Gallanex.Common.GridEx
-Imports Janus.Windows.GridEX
-Imports Janus.Windows.UI.Dock
 
-' The members of UsrViewOpportunityList that the plug-in (Gallanex.UI.Impact) calls: RefreshOpportunityListPlus
-' and OpenAbout as in 024's UsrViewOpportunityList.6.vb, the shared OpenDialogPrint as in 024's
-' UsrViewOpportunityList.10.vb (those files also hold handlers of controls the built designer lacks), and the
-' constructor the plug-in creates the view by (host, framework, view mode, tab mode), which no copy declares.
+' Members of UsrViewOpportunityList that its files and callers use and no copy declares: the constructor the
+' plug-in (Gallanex.UI.Impact) and the programs create the view by (host, framework, view mode, tab mode), the
+' view and tab modes, the current opportunity, the caption, the selection, the command handlers' detach and
+' attach, and the activity managers its schedule commands pass (as the task list's).
 Partial Public Class UsrViewOpportunityList
 
     Public Sub New(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityViewMode As GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As GallanexEnumorators.EntityTabMode)
@@ -19,120 +15,90 @@ Partial Public Class UsrViewOpportunityList
         Me._EntityViewMode = EntityViewMode
         Me._EntityTabMode = EntityTabMode
         InitializeComponent()
+        If HostApplication Is Nothing Then Return
+        ' As the task list's constructor: the preferences, the grid in the list's panel, the process tree in
+        ' the process panel; the selectors bind at the first refresh.
+        LoadPreferences()
+        Me.usrGridExOpps = New usrGridExOpps(HostApplication, HostFramework, Me, PreferencesOLP, PreferencesImpact)
+        Me.usrGridExOpps.Dock = DockStyle.Fill
+        Me.uiPanelOpportunities.Controls.Add(Me.usrGridExOpps)
+        Me.usrGridExOpps.GridEXAddHandlers()
+        Me.usrProcessTreeView = New TriStateTreeView(HostApplication, HostFramework, Me, ImageListCheckStates)
+        Me.usrProcessTreeView.Dock = DockStyle.Fill
+        Me.uiPanelProcessContainer.Controls.Add(Me.usrProcessTreeView)
+        Me.BindSelectors = True
     End Sub
 
-    Public Sub RefreshOpportunityListPlus()
-        If HostFramework Is Nothing Then Exit Sub
+    Public Property EntityViewMode() As GallanexEnumorators.EntityViewMode
+        Get
+            Return _EntityViewMode
+        End Get
+        Set(ByVal Value As GallanexEnumorators.EntityViewMode)
+            _EntityViewMode = Value
+        End Set
+    End Property
 
-        ' The previous root table and its columns are discarded. The new table has only the
-        ' "Opportunity User3" column, with editing off at both grid and table level.
-        If Me.NewRootTable Then
-            Me.usrGridExOpps.GridEX_Opps.RootTable = Nothing
-            Me.usrGridExOpps.GridEX_Opps.RootTable = New GridEXTable
+    Public Property EntityTabMode() As GallanexEnumorators.EntityTabMode
+        Get
+            Return _EntityTabMode
+        End Get
+        Set(ByVal Value As GallanexEnumorators.EntityTabMode)
+            _EntityTabMode = Value
+        End Set
+    End Property
 
-            Dim NewColumn As Janus.Windows.GridEX.GridEXColumn = New Janus.Windows.GridEX.GridEXColumn("Opportunity User3", Janus.Windows.GridEX.ColumnType.Text, Janus.Windows.GridEX.EditType.TextBox)
-            NewColumn.DataMember = "Opportunity User3"
-            NewColumn.Selectable = True
-            NewColumn.EditType = EditType.TextBox
-            Me.usrGridExOpps.GridEX_Opps.RootTable.Columns.Add(NewColumn)
+    ''' <summary>The opportunity of the grid's current row (Nothing on a row without data).</summary>
+    Public ReadOnly Property CurrentOpportunity() As Act.Framework.Opportunities.Opportunity
+        Get
+            Dim Row As Janus.Windows.GridEX.GridEXRow = Me.usrGridExOpps.GridEX_Opps.GetRow(Me.usrGridExOpps.GridEX_Opps.Row)
+            If Row Is Nothing OrElse Row.DataRow Is Nothing Then Return Nothing
+            Return Classes.Opportunities.GetOpportunityByGuid(HostFramework, Row.DataRow.item("OpportunityID").ToString)
+        End Get
+    End Property
 
-            Me.usrGridExOpps.GridEX_Opps.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.False
-            Me.usrGridExOpps.GridEX_Opps.RootTable.AllowEdit = Janus.Windows.GridEX.InheritableBoolean.False
+    ''' <summary>What the list holds, for messages: "opportunity" or "opportunities".</summary>
+    Public Function Caption(ByVal Plural As Boolean) As String
+        Return If(Plural, "opportunities", "opportunity")
+    End Function
+
+    ''' <summary>The IDs of the selected opportunities (of all the grid's rows when AllRows), separated by commas.</summary>
+    Public Function OpportunityListSelection(ByVal AllRows As Boolean) As String
+        Dim IDs As New List(Of String)
+        If AllRows Then
+            For Each Row As Janus.Windows.GridEX.GridEXRow In Me.usrGridExOpps.GridEX_Opps.GetRows()
+                If Row.DataRow IsNot Nothing Then IDs.Add(Row.DataRow.item("OpportunityID").ToString)
+            Next
+        Else
+            For Each Item As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExOpps.GridEX_Opps.SelectedItems
+                Dim Row As Janus.Windows.GridEX.GridEXRow = Item.GetRow()
+                If Row IsNot Nothing AndAlso Row.DataRow IsNot Nothing Then IDs.Add(Row.DataRow.item("OpportunityID").ToString)
+            Next
         End If
+        Return String.Join(",", IDs.ToArray())
+    End Function
 
-        ' Pending grid edits are committed before the table's columns are changed below.
-        Me.usrGridExOpps.GridEX_Opps.UpdateData()
-
-        ' Without SQL select support, the table's columns are added from the framework's field
-        ' descriptors.
-        If Not SupportSQLSelect Then
-            Classes.Opportunities.AddColumnsFromDescriptorsMutable(HostFramework, Me.oDSOpportunities.Tables(0))
-            ' ADO.NET will not change DataColumn.DataType once the column holds data, so the type
-            ' is only assigned when it is not already Guid. This line is outside any Try, so an
-            ' exception here leaves the method.
-            If Not Me.oDSOpportunities.Tables(0).Columns("OPPORTUNITY OpportunityID").DataType Is GetType(System.Guid) Then Me.oDSOpportunities.Tables(0).Columns("OPPORTUNITY OpportunityID").DataType = GetType(System.Guid)
-        End If
-
-        Try
-            ' SkipRefresh is a one-shot latch. A call that finds it set clears it and returns
-            ' before any reload. Every BindSelectorsAll call here is preceded by setting it, so
-            ' the first refresh after a rebind, wherever it comes from, is swallowed once.
-            If SkipRefresh Then
-                SkipRefresh = False
-                Exit Sub
-            End If
-            If BindSelectors Then
-                SkipRefresh = True
-                Me.BindSelectorsAll()
-                BindSelectors = False
-            End If
-            ' An empty date range grid forces a full rebind even when BindSelectors is False, so a
-            ' refresh with no date ranges loaded populates them.
-            If GridEXDateRange.RowCount = 0 Then
-                SkipRefresh = True
-                Me.BindSelectorsAll()
-                BindSelectors = False
-            End If
-        Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "RefreshOppsList:BindSelectorsAll")
-        End Try
-        Try
-            RefreshList()
-        Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "RefreshOppsList:RefreshOpportunityGrid")
-        End Try
-        ' The grid is refetched and repainted only while the filter panel is open.
-        If Not Me.uiPanelFilter.Closed Then
-            Me.usrGridExOpps.GridEX_Opps.Refetch()
-            Me.usrGridExOpps.GridEX_Opps.Refresh()
-        End If
-        Try
-            If Not HostApplication Is Nothing Then
-                ' If the host has no matching "statusBar" control, or it is not a StatusBar, the
-                ' failure lands in the Catch below. Panels(1) requires at least two panels.
-                Dim oBar As StatusBar = CType(Gallanex.Common.Classes.ACTAPPFunctions.FindControl("statusBar", HostApplication), StatusBar)
-                oBar.Panels(1).Text = "Impact - Opportunity Plus"
-                RefreshStatusPanel()
-            End If
-        Catch ex As Exception
-            Gallanex.Common.Utilities.LogError.Write(ex, "RefreshStatusPanel")
-        End Try
+    ''' <summary>Detaches the view's command handler (while rows are deleted); Addhandlers attaches it again.</summary>
+    Private Sub RemoveHandlers()
+        RemoveHandler UiCommandManager1.CommandClick, AddressOf UiCommandManager1_CommandClick
     End Sub
 
-    Public Sub OpenAbout()
-        Try
-
-            ' Preferences are saved first so the settings dialog works on the current state. They
-            ' are reloaded, and the list refreshed, only when the dialog returns OK.
-            SavePreferences()
-            Dim oAbout As New Gallanex.Common.Views.frmSettingsOpportunityList(Me.HostApplication, Me.HostFramework, Nothing, GallanexEnumorators.ProductMode.Opportunity, GallanexEnumorators.ApplicationMode.DetailView, String.Empty, String.Empty, GallanexEnumorators.PluginMode.None, Me.PreferencesOLP)
-            If oAbout.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                LoadPreferences()
-                Me.RefreshOpportunityListPlus()
-            End If
-        Catch ex As Exception
-            LogError.Write(ex, "OpenAbout")
-        End Try
-        ' This runs after the dialog whatever its result, including after an exception, so an
-        ' empty grid gets one more refresh.
-        If Me.usrGridExOpps.GridEX_Opps.RowCount = 0 Then
-            Me.RefreshOpportunityListPlus()
-        End If
+    Private Sub Addhandlers()
+        RemoveHandler UiCommandManager1.CommandClick, AddressOf UiCommandManager1_CommandClick
+        AddHandler UiCommandManager1.CommandClick, AddressOf UiCommandManager1_CommandClick
     End Sub
 
+    Private ReadOnly Property EntityManagerExtended() As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)
+        Get
+            If _EntityManagerExtended Is Nothing Then _EntityManagerExtended = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
+            Return _EntityManagerExtended
+        End Get
+    End Property
 
-    Public Shared Sub OpenDialogPrint(ByVal HostApplication As Act.UI.ActApplication, _
-                                      ByVal HostFramework As Act.Framework.ActFramework, _
-                                      ByVal Opportunity As Act.Framework.Opportunities.Opportunity, _
-                                      ByVal Preferences As Gallanex.Common.Classes.Preferences_OpportunityList)
-        Try
-            ' A single-opportunity print always uses the opportunity name as the document name; no
-            ' numbering is offered.
-            Gallanex.Common.DocEngine.Document.OpportunityPrint(HostApplication, HostFramework, Opportunity, Opportunity.Name, Preferences)
-
-        Catch ex As Exception
-            LogError.Write(ex, "OpenDialogPrint") : Exit Sub
-        End Try
-    End Sub
+    Private ReadOnly Property EntityManagerRelation() As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)
+        Get
+            If _EntityManagerRelation Is Nothing Then _EntityManagerRelation = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_RELATION_ENTITY_NAME)
+            Return _EntityManagerRelation
+        End Get
+    End Property
 
 End Class

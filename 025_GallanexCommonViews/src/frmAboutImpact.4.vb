@@ -345,7 +345,7 @@ Partial Public Class frmAboutImpact
 				cboRunReportMode.Items.Add(New Classes.Objects.ObjectNamed(DocEngine.Reports.RunMode.ProcessStartAdmin, "External Process (local admin)"))
 				cboRunReportMode.DisplayMember = "Name"
 				' Any stored run mode not listed here selects index 0.
-				Select Case PreferencesReportRuntime.GetValue("Report.RunMode")
+				Select Case PreferencesReportRuntime.GetValue("Report.RunMode.v12")
 					Case "InternalRun"
 						cboRunReportMode.SelectedIndex = 0
 					Case "InternalAutoRun"

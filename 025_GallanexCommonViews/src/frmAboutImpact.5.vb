@@ -119,15 +119,15 @@ Partial Public Class frmAboutImpact
             ' An unknown or missing selection falls back to InternalRun.
             Select Case cboRunReportMode.SelectedIndex
                 Case 0
-                    PreferencesReportRuntime.SetValue("Report.RunMode", "InternalRun")
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalRun")
                 Case 1
-                    PreferencesReportRuntime.SetValue("Report.RunMode", "InternalAutoRun")
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalAutoRun")
                 Case 2
-                    PreferencesReportRuntime.SetValue("Report.RunMode", "ProcessStart")
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "ProcessStart")
                 Case 3
-                    PreferencesReportRuntime.SetValue("Report.RunMode", "ProcessStartAdmin")
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "ProcessStartAdmin")
                 Case Else
-                    PreferencesReportRuntime.SetValue("Report.RunMode", "InternalRun")
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalRun")
             End Select
 
             If UiChkUseCategory.Checked Then

@@ -373,7 +373,7 @@ Partial Public Class frmDesigner
                 Me.PreferencesEntity.SetValue("TaskList.Show.OutlookTasks", "FALSE")
             End If
 
-
+            Return True
         Catch ex As Exception
             LogError.Write(ex, "SaveOptions")
         End Try

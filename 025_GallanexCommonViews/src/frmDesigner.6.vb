@@ -729,9 +729,10 @@ Partial Public Class frmDesigner
                 FolderName = Preferences.PreferenceFolderLocal(EntityName)
             End If
 
-            ' The layout file path is the preference folder, a backslash, the selected set's value
-            ' and ".layout". A set named "Default" reads "<folder>\Default.layout".
-            Dim myConfigFile As String = FolderName & "\" & lstColumnSets.SelectedItem.value.ToString() & ".layout"
+            ' The layout file path is the preference folder, a backslash and the selected set's file
+            ' name (the list holds names with their extension): "Default.layout" reads
+            ' "<folder>\Default.layout".
+            Dim myConfigFile As String = FolderName & "\" & lstColumnSets.SelectedItem.value.ToString() & IIf(lstColumnSets.SelectedItem.value.ToString().ToUpper.EndsWith(".LAYOUT"), "", ".layout")
 
             If IO.File.Exists(myConfigFile) Then
                 Dim LoadColor As Boolean = False

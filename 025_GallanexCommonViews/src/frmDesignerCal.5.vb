@@ -223,7 +223,7 @@ Partial Public Class frmDesignerCal
 
                 ' The schema is written with the data so the file reloads with the same column
                 ' types in BindGoogleCalendar.
-                oDSCalendarGoogle.WriteXml(PreferencesCVP.xmlFileNameCalendarGoogle, Data.XmlWriteMode.WriteSchema)
+                oDSCalendarGoogle.WriteXml(PreferencesCVP.xmlFileNameCalendarGoogle, System.Data.XmlWriteMode.WriteSchema)
 
             End If
 

@@ -56,14 +56,14 @@ Partial Public Class frmNextNumber
     Private HostApplication As ActApplication
     Private HostFramework As ActFramework
     Private CurrentOpportunity As Opportunity
-    Private PreferencesEntity As Gallanex.Common.Classes.Preferences_View
+    Private PreferencesEntity As Object  ' a view's Preferences_View or the opportunity list's Preferences_OpportunityList (both give PreferenceFolderShared)
 #End Region
 
     ''' <summary>
     ''' The opportunity and contact come from here. Merge-field rows take their values from the
     ''' opportunity's first contact, or from the current contact when the opportunity has none.
     ''' </summary>
-    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal CurrentOpportunity As Opportunity, ByVal PreferencesEntity As Gallanex.Common.Classes.Preferences_View)
+    Public Sub New(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal CurrentOpportunity As Opportunity, ByVal PreferencesEntity As Object)
 
         ' This call is required by the designer.
         InitializeComponent()

@@ -7,9 +7,9 @@ Public Class frmNextNumberEdit
 
     Private HostFramework As ActFramework
 
-    Private PreferencesEntity As Preferences_View
+    Private PreferencesEntity As Object
 
-    Sub New(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As ActFramework, ByVal PreferencesEntity As Preferences_View)
+    Sub New(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As ActFramework, ByVal PreferencesEntity As Object)
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()

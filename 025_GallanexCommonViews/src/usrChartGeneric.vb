@@ -10,6 +10,7 @@ Imports System.Windows.Forms.VisualStyles
 Imports Janus.Windows.GridEX
 Imports Gallanex.Common.Dashboards
 Imports Janus.Windows.EditControls
+Imports ComboStyle = Janus.Windows.EditControls.ComboStyle
 Imports System.Drawing.Imaging
 Imports Gallanex.Common.Utilities
 Imports Gallanex.Common.GridEx

@@ -315,7 +315,7 @@ Partial Public Class usrViewGeneric
                         ' URIs in the "Connected Menus" bar. They are kept in fields so that their
                         ' Click handlers stay attached.
                         ACTMenuRefreshCommandBar = CType(Me.HostApplication, ActApplication).Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/view/refresh")
-                        AddHandler ACTMenuRefreshCommandBar.Click, AddressOf ACTMenuRefreshEventHandler
+                        AddHandler ACTMenuRefreshCommandBar.Click, AddressOf RefreshList
                         ACTMenuSortCommandBar = CType(Me.HostApplication, ActApplication).Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/edit/sort")
                         AddHandler ACTMenuSortCommandBar.Click, AddressOf ACTMenuSortEventHandler
                     End If

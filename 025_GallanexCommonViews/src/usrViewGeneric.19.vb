@@ -279,7 +279,8 @@ Partial Public Class usrViewGeneric
                                                                             Me.EntityManagerExtended, _
                                                                             Me.RTFTextBox, _
                                                                             CalendarHourOFFSET, _
-                                                                            showTeamMemberData)
+                                                                            showTeamMemberData, _
+                                                                            Preferences.GetValue("UseDynamicMemberships") = "TRUE")
 
                                 ' These assignments run after PopulateActivityRowGridExV5, so
                                 ' they override anything it wrote to the same columns. Each

@@ -93,7 +93,7 @@ Partial Class usrViewGeneric
                     Dim ActivityPriorityRules As New Gallanex.Common.GridEx.Rules
 
                     Dim asd As New ActivityFieldDescriptor(ActivityField.StartDateTime)
-                    Dim dirr As System.ComponentModel.ListSortDirection = ComponentModel.ListSortDirection.Ascending
+                    Dim dirr As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending
 
                     ' With no saved sort, activities sort by StartDateTime ascending. When a saved
                     ' sort exists, only its first entry is used.
@@ -342,7 +342,7 @@ Partial Class usrViewGeneric
                         Dim Where As String = GetWhereStringfromFilterPanels(True)
                         If Where.Trim <> String.Empty Then Where = " WHERE " & Where
 
-                        CurrentHistoryListArray = SQL.getSQLGuids(HostFramework, Utilities.GallanexEnumorators.EntityDataMode.History, "Select HISTORYID from HISTORY " & Where & " " & GetOrderStringFromACT(1, ACTData.ACTTableName.History), VirtualMaxCount)
+                        CurrentHistoryListArray = SQL.getSQLGuids(HostFramework, Utilities.GallanexEnumorators.EntityDataMode.History, "Select HISTORYID from HISTORY " & Where & " " & GetOrderStringFromACT(ACTData.ACTTableName.History), VirtualMaxCount)
 
                         If CurrentHistoryListArray IsNot Nothing Then
                             EntityBindingSource.DataSource = CurrentHistoryListArray
@@ -373,7 +373,7 @@ Partial Class usrViewGeneric
                         Dim Where As String = GetWhereStringfromFilterPanels(True)
                         If Where.Trim <> String.Empty Then Where = " WHERE " & Where
 
-                        CurrentNoteListArray = SQL.getSQLGuids(HostFramework, Utilities.GallanexEnumorators.EntityDataMode.History, "Select NOTEID from NOTE " & Where & " " & GetOrderStringFromACT(1, ACTData.ACTTableName.Note), VirtualMaxCount)
+                        CurrentNoteListArray = SQL.getSQLGuids(HostFramework, Utilities.GallanexEnumorators.EntityDataMode.History, "Select NOTEID from NOTE " & Where & " " & GetOrderStringFromACT(ACTData.ACTTableName.Note), VirtualMaxCount)
 
                         If CurrentNoteListArray IsNot Nothing Then
                             ' For notes, the cap notice is shown before binding, so the grid

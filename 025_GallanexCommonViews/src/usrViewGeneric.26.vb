@@ -401,7 +401,7 @@ Partial Public Class usrViewGeneric
                 ' exists, is shown, and stays unlinked. It goes into the first stage of the first
                 ' process. The estimated close date is today's date with no time part, plus 60
                 ' days.
-                newOpportunity = HostFramework.Opportunities.CreateOpportunity(oName, Act.Framework.Opportunities.OpportunityStatus.Open, HostFramework.StageManager.Processes.Item(0).Stages.Item(0), Now.Date.AddDays(60), False)
+                newOpportunity = HostFramework.Opportunities.CreateOpportunity(oName, Act.Framework.Opportunities.OpportunityStatus.Open, HostFramework.StageManager.Processes(0).Stages(0), Now.Date.AddDays(60), False)
                 Try
                     ' The match is on the host's view interface name. Any other view leaves the
                     ' opportunity unlinked.

@@ -470,7 +470,7 @@ Partial Public Class usrViewGeneric
                     ' framework's user enumeration, and the display name is the text. For example,
                     ' the third user listed gets value 3.
                     Dim userIndex As Integer = 1
-                    For Each u As Users.User In Me.HostFramework.Users.Users
+                    For Each u As Act.Framework.Users.User In Me.HostFramework.Users.Users
                         .Add(New Janus.Windows.GridEX.GridEXValueListItem(userIndex, u.DisplayName))
                         userIndex += 1
                     Next
@@ -520,7 +520,7 @@ Partial Public Class usrViewGeneric
             ' The edited cell's text is matched against user display names. The first equal name
             ' ends the loop, so duplicate names resolve to the earliest user.
             If e.Column.Tag.ToString.Contains("MANAGER.NAME") = True Then
-                Dim ActUser As Users.User
+                Dim ActUser As Act.Framework.Users.User
 
                 For Each ActUser In Me.HostFramework.Users.Users
                     If ActUser.DisplayName = Me.usrGridExGeneric.GridEX.GetRow(Me.usrGridExGeneric.GridEX.Row).Cells.Item(e.Column).Text Then

@@ -68,7 +68,7 @@ Partial Public Class usrViewGeneric
                                 If HostApplication.ApplicationState.CurrentContactList IsNot Nothing Then
                                     Dim index As Integer = HostApplication.ApplicationState.CurrentContactList.IndexOf(contact)
                                     If index <> -1 Then
-                                        Dim grid = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
+                                        Dim grid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
                                         If grid IsNot Nothing Then
                                             ts = Microsoft.VisualBasic.DateAndTime.Now
                                             Dim CntMin As Integer = 0
@@ -123,7 +123,7 @@ Partial Public Class usrViewGeneric
                                     If HostApplication.ApplicationState.CurrentCompanyList IsNot Nothing Then
                                         Dim index As Integer = HostApplication.ApplicationState.CurrentCompanyList.IndexOf(company)
                                         If index <> -1 Then
-                                            Dim grid = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
+                                            Dim grid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
                                             If grid IsNot Nothing Then
                                                 ts = Microsoft.VisualBasic.DateAndTime.Now
                                                 Dim CntMin As Integer = 0
@@ -171,7 +171,7 @@ Partial Public Class usrViewGeneric
                                     If HostApplication.ApplicationState.CurrentGroupList IsNot Nothing Then
                                         Dim index As Integer = HostApplication.ApplicationState.CurrentGroupList.IndexOf(group)
                                         If index <> -1 Then
-                                            Dim grid = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
+                                            Dim grid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
                                             If grid IsNot Nothing Then
                                                 ts = Microsoft.VisualBasic.DateAndTime.Now
                                                 Dim CntMin As Integer = 0
@@ -220,7 +220,7 @@ Partial Public Class usrViewGeneric
                                     If HostApplication.ApplicationState.CurrentOpportunities IsNot Nothing Then
                                         Dim index As Integer = HostApplication.ApplicationState.CurrentOpportunities.IndexOf(opportunity)
                                         If index <> -1 Then
-                                            Dim grid = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
+                                            Dim grid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("grid", HostApplication)
                                             If grid IsNot Nothing Then
                                                 ts = Microsoft.VisualBasic.DateAndTime.Now
                                                 Dim CntMin As Integer = 0

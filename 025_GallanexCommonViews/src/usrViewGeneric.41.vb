@@ -31,7 +31,6 @@ Imports Gallanex.Common.Utilities.StringFunctions
 Imports Act.Shared.Collections
 Imports Janus.Windows.UI.CommandBars
 Imports Act.Framework.Security
-Imports Gallanex.Common.Utilities.LogError
 Imports Act.UI.Core
 
 

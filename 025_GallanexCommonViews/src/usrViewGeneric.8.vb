@@ -53,10 +53,10 @@ Partial Public Class usrViewGeneric
                                     DisplayName = String.Empty 'set the fieldname we acctually want
                                     ' The alias wins over the display name, so the column name
                                     ' follows the alias whenever one is set.
-                                    If CType(Sort.Property, Companies.CompanyFieldDescriptor).Alias Is Nothing Then
-                                        DisplayName = CType(Sort.Property, Companies.CompanyFieldDescriptor).DisplayName
+                                    If CType(Sort.Property, Act.Framework.Companies.CompanyFieldDescriptor).Alias Is Nothing Then
+                                        DisplayName = CType(Sort.Property, Act.Framework.Companies.CompanyFieldDescriptor).DisplayName
                                     Else
-                                        DisplayName = CType(Sort.Property, Companies.CompanyFieldDescriptor).Alias
+                                        DisplayName = CType(Sort.Property, Act.Framework.Companies.CompanyFieldDescriptor).Alias
                                     End If
                                     ' Example: Name ascending, then City descending, gives "ORDER
                                     ' BY  [COMPANY Name] ASC ,  [COMPANY City]  DESC ". The
@@ -80,10 +80,10 @@ Partial Public Class usrViewGeneric
                                 Dim DisplayName As String = String.Empty
                                 For Each Sort As Act.Shared.Collections.SortCriteria In HostApplication.ApplicationState.CurrentContactList.SortCriteria
                                     DisplayName = String.Empty 'set the fieldname we acctually want
-                                    If CType(Sort.Property, Contacts.ContactFieldDescriptor).Alias Is Nothing Then
-                                        DisplayName = CType(Sort.Property, Contacts.ContactFieldDescriptor).DisplayName
+                                    If CType(Sort.Property, Act.Framework.Contacts.ContactFieldDescriptor).Alias Is Nothing Then
+                                        DisplayName = CType(Sort.Property, Act.Framework.Contacts.ContactFieldDescriptor).DisplayName
                                     Else
-                                        DisplayName = CType(Sort.Property, Contacts.ContactFieldDescriptor).Alias
+                                        DisplayName = CType(Sort.Property, Act.Framework.Contacts.ContactFieldDescriptor).Alias
                                     End If
                                     OrderString = OrderString _
                                     + IIf(OrderString = String.Empty, String.Empty, ", ") _
@@ -107,10 +107,10 @@ Partial Public Class usrViewGeneric
                                 Dim DisplayName As String = String.Empty
                                 For Each Sort As Act.Shared.Collections.SortCriteria In HostApplication.ApplicationState.CurrentGroupList.SortCriteria
                                     DisplayName = String.Empty 'set the fieldname we acctually want
-                                    If CType(Sort.Property, Groups.GroupFieldDescriptor).Alias Is Nothing Then
-                                        DisplayName = CType(Sort.Property, Groups.GroupFieldDescriptor).DisplayName
+                                    If CType(Sort.Property, Act.Framework.Groups.GroupFieldDescriptor).Alias Is Nothing Then
+                                        DisplayName = CType(Sort.Property, Act.Framework.Groups.GroupFieldDescriptor).DisplayName
                                     Else
-                                        DisplayName = CType(Sort.Property, Groups.GroupFieldDescriptor).Alias
+                                        DisplayName = CType(Sort.Property, Act.Framework.Groups.GroupFieldDescriptor).Alias
                                     End If
                                     OrderString = OrderString _
                                     + IIf(OrderString = String.Empty, String.Empty, ", ") _
@@ -129,7 +129,7 @@ Partial Public Class usrViewGeneric
                                 Dim DisplayName As String = String.Empty
                                 For Each Sort As Act.Shared.Collections.SortCriteria In CurrentHistorySort
                                     DisplayName = String.Empty
-                                    DisplayName = CType(Sort.Property, Histories.HistoryFieldDescriptor).DisplayName
+                                    DisplayName = CType(Sort.Property, Act.Framework.Histories.HistoryFieldDescriptor).DisplayName
                                     ' Matching ignores case. Labels not listed pass through
                                     ' unchanged and without a table prefix, so they must already
                                     ' be valid column names for the query.
@@ -157,7 +157,7 @@ Partial Public Class usrViewGeneric
                                 Dim DisplayName As String = String.Empty
                                 For Each Sort As Act.Shared.Collections.SortCriteria In CurrentNoteSort
                                     DisplayName = String.Empty
-                                    DisplayName = CType(Sort.Property, Notes.NoteFieldDescriptor).DisplayName
+                                    DisplayName = CType(Sort.Property, Act.Framework.Notes.NoteFieldDescriptor).DisplayName
                                     ' Same rule as history: only these labels are mapped to NOTE
                                     ' columns, and any other label is used as the column name
                                     ' itself.

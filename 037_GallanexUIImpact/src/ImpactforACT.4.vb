@@ -365,7 +365,7 @@ Partial Public Class ImpactforACT
     ''' Keeps our calendar's mode in step with the host calendar's view mode. All five host view
     ''' events are routed here.
     ''' </summary>
-    Friend Sub HostApplication_CurrentCalendarViewChanged()
+    Friend Sub HostApplication_CurrentCalendarViewChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
             ' A floating calendar form keeps its own mode, so syncing stops when FormFloat is

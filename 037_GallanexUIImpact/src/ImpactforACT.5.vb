@@ -289,7 +289,7 @@ Implements IPlugin
 					Dim openform As New frmAboutContactList(Me.HostApplication, Me.HostFramework, GallanexEnumorators.PluginMode.Impact, Me.odsSubEntities, Me.ProductMode, Me.ApplicationMode, DesktopClients.Act2014, String.Empty, PreferencesContactList)
 					openform.ShowDialog(Me.HostApplication)
 					RemoveHandler frmAboutContactList.PreferencesSaved, AddressOf PreferencesSaved
-				Case GallanexEnumorators.PluginMode.Impact, GallanexEnumorators.PluginMode.Mail
+				Case GallanexEnumorators.PluginMode.Impact, GallanexEnumorators.PluginMode.Mail, GallanexEnumorators.PluginMode.Professional
 					AddHandler frmAboutImpact.PreferencesSaved, AddressOf PreferencesSaved
 					' The Impact dialog receives the main preferences plus every view's preference
 					' object.

@@ -411,7 +411,7 @@ Partial Public Class usrNavigationGallanex
     End Sub
 
     Private Sub UiCommandManager1_CommandClick(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles UiCommandManager1.CommandClick
-        ' Command names are matched exactly, including spacing.
+        ' Command names are matched exactly.
         Select Case e.Command.Name
             Case "mnuGrid_Add"
                 AddContactToFavorites()
@@ -454,9 +454,9 @@ Partial Public Class usrNavigationGallanex
                 LookupRemove()
             Case "mnuGrid_LookupsCreate"
                 LookupCreate()
-            Case " mnuGrid_LookupsSave"
+            Case "mnuGrid_LookupsSave"
                 LookupSave()
-            Case " mnuGrid_LookupsEdit"
+            Case "mnuGrid_LookupsEdit"
                 EditCriteria()
             Case " mnuGrid_LookupsRemoveAll"
 

@@ -241,7 +241,7 @@ Partial Public Class usrNavigationGallanex
 
             ' Only non-empty tables are written, so an empty set leaves any existing file
             ' untouched. The writes run in order, and an exception stops the later ones.
-            If Me.oDSFilesACTLookups.Tables("Rules").Rows.Count <> 0 Then Me.oDSFilesACTLookups.WriteXml(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() + "Queries\QueriesRules.xml")
+            If Me.oDSFilesACTLookups.Tables("Rules").Rows.Count <> 0 Then Me.oDSFilesACTLookups.WriteXml(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() + "\Queries\QueriesRules.xml")
             If Me.oDSFilesCLPLookups.Tables("Rules").Rows.Count <> 0 Then Me.oDSFilesCLPLookups.WriteXml(Me.xmlFileNameLookupRules)
             If Me.oDSFilesLookupLists.Tables("Rules").Rows.Count <> 0 Then Me.oDSFilesLookupLists.WriteXml(Me.xmlFileNameContactListsRules)
         Catch exp As UnauthorizedAccessException

@@ -204,9 +204,6 @@ Partial Public Class usrNavigationGallanex
             m_GridExRowFormatCon = New myGridEXFormatCondition(Color.Black)
             LogError.Write(ex, "GridExBaseCon")
         End Try
-        ' The result is set to Nothing here on every path that reaches this line, whatever was
-        ' built above.
-        m_GridExRowFormatCon = Nothing
         Return m_GridExRowFormatCon
     End Function
     ''' <summary>

@@ -102,7 +102,7 @@ Public Class usrTabControlGeneric
         usrViewGeneric.Dispose()
     End Sub
 
-    Private Sub AddUsrViewSubEntity()
+    Private Sub AddUsrViewSubEntity(ByVal sender As Object, ByVal e As PaintEventArgs)
         Try
             Me.pnlStartup.Visible = True
             Me.pnlToolbar.Visible = True

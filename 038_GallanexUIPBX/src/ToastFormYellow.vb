@@ -283,13 +283,13 @@ Public Class ToastFormYellow
 
         ' This snaps to the target once both axes are within one step, so the last move never
         ' overshoots and oscillates.
-        If Math.Abs(dx) <= SlideStep AndAlso Math.Abs(dy) <= SlideStep Then
+        If System.Math.Abs(dx) <= SlideStep AndAlso System.Math.Abs(dy) <= SlideStep Then
             Me.Location = targetLocation
             slideTimer.Stop()
         Else
             ' Each axis moves independently by at most SlideStep toward the target.
-            Dim nx As Integer = Me.Left + Math.Sign(dx) * Math.Min(Math.Abs(dx), SlideStep)
-            Dim ny As Integer = Me.Top + Math.Sign(dy) * Math.Min(Math.Abs(dy), SlideStep)
+            Dim nx As Integer = Me.Left + System.Math.Sign(dx) * System.Math.Min(System.Math.Abs(dx), SlideStep)
+            Dim ny As Integer = Me.Top + System.Math.Sign(dy) * System.Math.Min(System.Math.Abs(dy), SlideStep)
             Me.Location = New Point(nx, ny)
         End If
     End Sub

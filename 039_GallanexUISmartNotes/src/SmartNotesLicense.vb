@@ -2462,7 +2462,7 @@ Public Class SmartNotesLicense
             If ProductMode = Util.ProductMode.Commercial Or ProductMode = Util.ProductMode.NFR Then
 
                 'Check we have the custom tables in our database
-                If CustomTables.SmartNotesCustomTablesInstalled(HostFramework) Then
+                If SmartNotesCustomTablesInstalled(HostFramework) Then
                     Dim preferencesName As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V5\\Gallanex.UI.Toolkit\"
                     Dim dataAreaName As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString
                     Dim ToolKitWorkingDirectory As String = String.Empty
@@ -2563,7 +2563,7 @@ Public Class SmartNotesLicense
                     If Gallanex.Common.Classes.ACTData.CanUserModifyDatabase(HostFramework) Then
                         ' This overload, given preferences, is the one that installs the tables,
                         ' not just a check.
-                        CustomTables.SmartNotesCustomTablesInstalled(HostFramework, PreferencesSNFA, PreferencesDIT)
+                        SmartNotesCustomTablesInstalled(HostFramework, PreferencesSNFA, PreferencesDIT)
                     ElseIf HostFramework.ActDatabase.IsSubscriber Then
                         MessageBox.Show("You cannot make changes to a remote database .", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
@@ -2604,7 +2604,7 @@ Public Class SmartNotesLicense
                 ScheduleEmailAlerts = New Janus.Windows.Schedule.Schedule
             End If
             PreferencesSNFA.LoadRulesEmail(ScheduleEmailAlerts)
-            ManualNotesEnabled = CustomTables.SmartNotesCustomTablesInstalled(HostFramework)
+            ManualNotesEnabled = SmartNotesCustomTablesInstalled(HostFramework)
 
             PreferencesPrint = New Gallanex.Common.DocEngine.PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V5\\Gallanex.Common.DocEngine\")
 

@@ -1,6 +1,7 @@
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Utilities
 Imports Act.Framework.Database
+Imports Objects = Gallanex.Common.Classes.Objects
 
 Public Class frmSelectCustomField
     Private HostApplication As Act.UI.ActApplication

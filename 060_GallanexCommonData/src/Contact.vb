@@ -11,7 +11,7 @@ Imports Act.Framework.MutableEntities
 Imports Act.Framework.Reports
 Imports Gallanex.Common.Classes
 
-Public Class contact
+Friend Class contact
 
     Private _ret As Act.Framework.Contacts.Contact
     Private hostframework As Act.Framework.ActFramework

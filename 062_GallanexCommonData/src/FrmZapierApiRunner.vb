@@ -436,14 +436,14 @@ Partial Public NotInheritable Class FrmZapierApiRunner
             ToggleButtons(False)
             SaveSettingsFromUi()
 
-            Dim currentContact As Contact
+            Dim currentContact As Act.Framework.Contacts.Contact
             Dim settings As ZapierApiRequestSettings
             Dim client As ZapierApiRunnerClient
             Dim response As ZapierApiRunnerResponse
 
             ' Anything the reader returns that is not a Contact is treated the same as no current
             ' contact.
-            currentContact = TryCast(ActContactReader.GetCurrentContact(_hostApp), Contact)
+            currentContact = TryCast(ActContactReader.GetCurrentContact(_hostApp), Act.Framework.Contacts.Contact)
             If currentContact Is Nothing Then Throw New InvalidOperationException("No current ACT contact was found.")
 
             settings = BuildRequestSettings(currentContact)
@@ -468,7 +468,7 @@ Partial Public NotInheritable Class FrmZapierApiRunner
             Dim sentCount As Integer
             Dim failedCount As Integer
             Dim lastResponse As ZapierApiRunnerResponse
-            Dim listContact As Contact
+            Dim listContact As Act.Framework.Contacts.Contact
             Dim settings As ZapierApiRequestSettings
 
             contacts = _hostApp.ApplicationState.CurrentContactList
@@ -523,7 +523,7 @@ Partial Public NotInheritable Class FrmZapierApiRunner
         End Try
     End Sub
 
-    Private Function BuildRequestSettings(sourceContact As Contact) As ZapierApiRequestSettings
+    Private Function BuildRequestSettings(sourceContact As Act.Framework.Contacts.Contact) As ZapierApiRequestSettings
         Dim settings As ZapierApiRequestSettings
         Dim methodName As String
         Dim authMode As String

@@ -897,7 +897,7 @@ Public Class Script
         ' The expiry is moved 300 seconds early, but never to less than 60 seconds from now.
         ' Example: expires_in 3600 stores now + 3300 s, while expires_in 300 or 120 stores now +
         ' 60 s.
-        settings.AccessTokenExpiresUtc = Date.UtcNow.AddSeconds(Math.Max(60, expiresIn - 300))
+        settings.AccessTokenExpiresUtc = Date.UtcNow.AddSeconds(System.Math.Max(60, expiresIn - 300))
 
     End Sub
 
@@ -1458,7 +1458,7 @@ Public Class Script
         End Try
 
     End Function
-    Public Shared Function CreateContact(ByVal HostApplication As ActApplication) As Contact
+    Public Shared Function CreateContact(ByVal HostApplication As ActApplication) As Act.Framework.Contacts.Contact
 
         Try
             HostApplication.UIContactManager.CreateContact()
@@ -1500,7 +1500,7 @@ Public Class Script
                     Case "Act.UI.IGroupListView"
                         HostApplication.ApplicationState.CurrentGroup.AppendStaticContacts(cContactPickerDialog.SelectedContacts)
                     Case "Act.UI.IOpportunityView"
-                        For Each item As Contact In cContactPickerDialog.SelectedContacts
+                        For Each item As Act.Framework.Contacts.Contact In cContactPickerDialog.SelectedContacts
                             HostApplication.ApplicationState.CurrentOpportunity.UpdateContacts(New Guid() {item.ID}, Nothing)
                         Next
                     Case "Act.UI.ITaskView"
@@ -1918,14 +1918,14 @@ Public Class Script
                 ContactList = Classes.Contacts.GetContactsfromPicker(HostApplication, HostApplication.ActFramework, cOpportunity.GetContacts(Nothing))
                 If Not (ContactList Is Nothing) Then
                     If ContactList.Count = 0 Then
-                        For Each item As Contact In cOpportunity.GetContacts(Nothing)
+                        For Each item As Act.Framework.Contacts.Contact In cOpportunity.GetContacts(Nothing)
                             cOpportunity.UpdateContacts(Nothing, New Guid() {item.ID})
                         Next
                     Else
-                        For Each item As Contact In cOpportunity.GetContacts(Nothing)
+                        For Each item As Act.Framework.Contacts.Contact In cOpportunity.GetContacts(Nothing)
                             cOpportunity.UpdateContacts(Nothing, New Guid() {item.ID})
                         Next
-                        For Each item As Contact In ContactList
+                        For Each item As Act.Framework.Contacts.Contact In ContactList
                             cOpportunity.UpdateContacts(New Guid() {item.ID}, Nothing)
                         Next
                     End If
@@ -2018,7 +2018,7 @@ Public Class Script
     ''' through a General history. Failures are logged and not rethrown, so the caller then gets
     ''' Nothing.
     ''' </summary>
-    Public Shared Function AttachDocumentToContact(ByVal HostApplication As ActApplication, ByVal cContact As Contact, ByVal sDocumentName As String, ByVal sDisplayName As String) As Attachment
+    Public Shared Function AttachDocumentToContact(ByVal HostApplication As ActApplication, ByVal cContact As Act.Framework.Contacts.Contact, ByVal sDocumentName As String, ByVal sDisplayName As String) As Attachment
 
         Dim AttachedFile As Attachment
 

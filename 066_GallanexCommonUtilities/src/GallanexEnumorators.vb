@@ -1021,6 +1021,8 @@ Public Class GallanexEnumorators
         zactGroups = 5760
         zactOpportunity = 5792
         ZERO = 5824
+        ' Used by Dashboards.v4's chart and pivot components (a new value, as above).
+        UseParentTab = 5856
     End Enum
 
 
@@ -1147,6 +1149,8 @@ Public Class GallanexEnumorators
         WindowsCWF = 53
         WinForms = 54
         WordOutlook = 55
+        ' Used by Dashboards.v4's chart and pivot components (a new value, as above).
+        TBS = 56
     End Enum
     Public Enum EmailClient
         SMTP = 0
@@ -1220,6 +1224,7 @@ Public Class GallanexEnumorators
         TSRDP = 20
         Web = 21
         WorkStation = 22
+        Local = 23
     End Enum
 
     ''' <summary>
@@ -1549,6 +1554,8 @@ Public Class GallanexEnumorators
         Unlicensed = -60
         Vendor = -61
         Workflow = -62
+        Commercial = -63
+        NFR = -64
     End Enum
     Public Enum AutomationType As Integer
         Unknown = -1
@@ -1559,12 +1566,13 @@ Public Class GallanexEnumorators
         Alert = 4
         AIStudio = 5
         ' Members the callers in the project's folders use that no folder declared; new values,
-        ' none equal to an existing member's.
+        ' none equal to an existing member's, but for the campaign editor's e-mail names of the
+        ' three kinds it edits (its constructor and rows take one name, its run and copy the other).
         Automation = 6
         Contact = 7
-        EmailAutomation = 8
-        EmailCampaign = 9
-        EmailNotification = 10
+        EmailAutomation = Automation
+        EmailCampaign = Campaign
+        EmailNotification = Notification
         General = 11
         Manual = 12
         Opportunity = 13

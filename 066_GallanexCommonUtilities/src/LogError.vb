@@ -39,7 +39,7 @@ Public NotInheritable Class LogError
 
         If myException IsNot Nothing Then
             ' The exception Source is passed as both the plugin name and the plugin version.
-            Write(myException, sDescription, myException.Source.ToString, myException.Source.ToString, "support@vendor.example", "")
+            Write(myException, sDescription, Convert.ToString(myException.Source), Convert.ToString(myException.Source), "support@vendor.example", "")
         Else
             Write(myException, sDescription, "", "", "support@vendor.example", "")
         End If

@@ -47,4 +47,12 @@ Partial Public Class GridExFunctions
         Return GridExBase(m_grid, cRow, RuleType, CationColumn, Guid.Empty)
     End Function
 
+    ''' <summary>
+    ''' The kinds of rule rows GridExBase makes conditions of (its RuleType; written: Views' usrViewGeneric names it, no
+    ''' folder declares it). A view's query rules are rule type 0, as 023's copy of the same call passes.
+    ''' </summary>
+    Public Enum GridExRowType As Integer
+        ContactViewRules = 0
+    End Enum
+
 End Class

@@ -8,6 +8,7 @@ Imports Janus.Windows.UI
 Imports Janus.Windows.UI.CommandBars
 Imports Janus.Windows.EditControls
 Imports InheritableBoolean = Janus.Windows.UI.InheritableBoolean
+Imports ComboStyle = Janus.Windows.EditControls.ComboStyle
 
 ''' <summary>
 ''' Modal preview for a GridEX print document. The page setup, fit and group/row choices are kept on

@@ -21,7 +21,7 @@ Public Class CompanyTextBox
     Implements IHostControlBoundComponent
 
     Private _RunDesignerWizard As Boolean = True
-    Public Property RunDesignerWizard As Boolean Implements IHostControlBoundComponent.RunDesignerWizard
+    Public Property RunDesignerWizard As Boolean
         Get
             Return _RunDesignerWizard
         End Get
@@ -31,7 +31,7 @@ Public Class CompanyTextBox
     ''' <summary>
     ''' The wizard runs only in the designer. At run time this call does nothing.
     ''' </summary>
-    Public Sub RunWizard() Implements IHostControlBoundComponent.RunWizard
+    Public Sub RunWizard()
         Try
             If Me.DesignMode Then
                 Me.RunDesignerWizard = True

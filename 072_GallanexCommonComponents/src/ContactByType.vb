@@ -880,7 +880,7 @@ Public Class ContactByType
         Dim col As Act.Framework.Lookups.ContactColumn = HostFramework.Lookups.GetCriteriaColumn(cfd)
 
         Dim co As Act.Framework.Lookups.Criteria
-        co = New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.None, 0, 0, col, Act.Framework.Lookups.OperatorEnum.Equals, value)
+        co = New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.None, 0, 0, col, Act.Framework.Lookups.OperatorEnum.EndsWith, value)
 
         Dim l As Act.Framework.Lookups.Criteria()
         ' A single-element criteria array, holding only the domain condition.

@@ -151,7 +151,7 @@ Public Class ContactTextBox
   ''' RefreshUI takes no arguments, so each new AddressOf would build a different wrapper that
   ''' RemoveHandler could not match.
   ''' </summary>
-  Private RefreshListDetailsEventHandler As EventHandler = AddressOf RefreshUI
+  Private RefreshListDetailsEventHandler As EventHandler = Sub(sender As Object, e As EventArgs) RefreshUI()
 #End Region
 
 #Region "LayoutToolBoxFriendlyName"

@@ -125,7 +125,7 @@ Public Class wzdSelectToggleField
                     Me.cboTableType.Visible = False
                     Me.lblTableType.Visible = False
 
-                    Dim objectManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, EntityName)
+                    Dim objectManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, EntityName)
 
                     If Not objectManager Is Nothing Then
                         'so now load all the custom fields for that object or entity

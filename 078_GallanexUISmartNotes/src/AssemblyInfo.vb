@@ -16,7 +16,7 @@ Imports System.Runtime.InteropServices
 <Assembly: Guid("289E441E-4526-406e-94F8-66707D937127")> 
 #End If
 
-Public Class AssemblyInfo
+Public Class AssemblyInfoEx
     Dim myType As Type
 
     'Initializing the Type variable assign the System.Type object

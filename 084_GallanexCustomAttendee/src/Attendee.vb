@@ -48,7 +48,7 @@ Public Class Attendee
             ' The manager is created on first use and cached. If no entity matches the saved name,
             ' it stays Nothing and the lookup is tried again on the next access.
             If _EntityManagerEnrollment Is Nothing Then
-                Dim CustomEntityDescriptor = GetCustomEntityDescriptor(EntityNameEnrollment)
+                Dim CustomEntityDescriptor = GetCustomEntityDescriptor(ACTAPP.ActFramework, EntityNameEnrollment)
                 If Not CustomEntityDescriptor Is Nothing Then
                     _EntityManagerEnrollment = ACTAPP.ActFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(CustomEntityDescriptor)
                 End If
@@ -75,7 +75,7 @@ Public Class Attendee
 
         Get
             If _EntityManagerAttendance Is Nothing Then
-                Dim CustomEntityDescriptor = GetCustomEntityDescriptor(EntityNameAttendance)
+                Dim CustomEntityDescriptor = GetCustomEntityDescriptor(ACTAPP.ActFramework, EntityNameAttendance)
                 If Not CustomEntityDescriptor Is Nothing Then
                     _EntityManagerAttendance = ACTAPP.ActFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(CustomEntityDescriptor)
                 End If
@@ -274,13 +274,13 @@ Public Class Attendee
                             ' With no existing record, a new one is created and saved before it is
                             ' opened for editing.
                             If CustomEntityList.Count = 0 Then
-                                CustomSubEntity = SubEntityItemAdd(EntityNameAttendance, ContactList, CustomSubItem, EntityNameEnrollment)
+                                CustomSubEntity = SubEntityItemAdd(ACTAPP.ActFramework, EntityNameAttendance, ContactList, CustomSubItem, EntityNameEnrollment)
                                 CustomSubEntity.Update()
                             Else
                                 ' No is the default button, so pressing Enter edits the existing
                                 ' record instead of creating a duplicate.
                                 If System.Windows.Forms.MessageBox.Show("This contact has an attendance record for " & EntityNameEnrollment & "." & Chr(13) & Chr(13) & "Create a second attendance record?", AssemblyInfo.Product, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                                    CustomSubEntity = SubEntityItemAdd(EntityNameAttendance, ContactList, CustomSubItem, EntityNameEnrollment)
+                                    CustomSubEntity = SubEntityItemAdd(ACTAPP.ActFramework, EntityNameAttendance, ContactList, CustomSubItem, EntityNameEnrollment)
                                     CustomSubEntity.Update()
                                 Else
                                     ' When several records exist, only the first one returned is
@@ -295,7 +295,7 @@ Public Class Attendee
                             Dim BindingSource2 As New BindingSource With {
                                 .DataSource = CustomEntityList2
                             }
-                            SubEntityItemEdit(CustomSubEntity, CustomSubItem, EntityNameAttendance, EntityManagerAttendance, BindingSource2, Nothing, Nothing, Nothing, Nothing)
+                            SubEntityItemEdit(ACTAPP, ACTAPP.ActFramework, CustomSubEntity, EntityManagerAttendance, BindingSource2, True)
                         End If
                     End If
 
@@ -306,7 +306,7 @@ Public Class Attendee
                         CustomSubItem = Form.getSelectSubItem
                         If Not CustomSubItem Is Nothing Then
                             ' The item is saved only when the contact was actually added.
-                            If AddContactToEntity(CustomSubItem, ACTAPP.ApplicationState.CurrentContact) Then
+                            If AddContactToEntity(ACTAPP.ActFramework, CustomSubItem, ACTAPP.ApplicationState.CurrentContact) Then
                                 CustomSubItem.Update()
                             End If
                         End If

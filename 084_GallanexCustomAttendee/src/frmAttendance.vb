@@ -48,9 +48,9 @@ Public Class frmAttendance
 
             If EntityManagerEnrollment IsNot Nothing Then
                 If chkShowAllEvents.Checked Then
-                    DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment)
+                    DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment, Nothing, Nothing)
                 Else
-                    DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment, ACTAPP.ApplicationState.CurrentContact)
+                    DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment, ACTAPP.ApplicationState.CurrentContact, Nothing, Nothing)
                 End If
                 ' Columns come from the bound list, so the saved layout is reapplied after every
                 ' bind.
@@ -75,7 +75,7 @@ Public Class frmAttendance
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
                 Forms.SavePosition(Me, Preferences, False)
             Else
-                Forms.SavePosition(Me, Preferences)
+                Forms.SavePosition(Me, Preferences, True)
             End If
         Catch ex As Exception
 

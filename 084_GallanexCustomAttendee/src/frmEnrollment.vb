@@ -38,7 +38,7 @@ Public Class frmEnrollment
             ' With no manager the grid stays unbound; the layout is restored only after binding,
             ' once columns exist.
             If EntityManagerEnrollment IsNot Nothing Then
-                DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment)
+                DataGridView1.DataSource = CustomSubEntity.GetEntityList(EntityManagerEnrollment, Nothing, Nothing)
                 Forms.RestoreControlGridView(Me.DataGridView1, Preferences)
             End If
         Catch ex As Exception
@@ -61,7 +61,7 @@ Public Class frmEnrollment
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
                 Forms.SavePosition(Me, Preferences, False)
             Else
-                Forms.SavePosition(Me, Preferences)
+                Forms.SavePosition(Me, Preferences, True)
             End If
         Catch ex As Exception
 

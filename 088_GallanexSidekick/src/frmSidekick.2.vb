@@ -6,11 +6,13 @@ Imports Janus.Windows.GridEX
 Imports Janus.Windows.UI
 Imports Janus.Windows.UI.CommandBars
 Imports Janus.Windows.UI.Dock
+Imports Gallanex.Common.GridEx.PanelFunctions
 
 Imports Act.UI
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Classes.Objects
 Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.Utilities.Computer
 Imports Gallanex.Common.GridEx
 
 Imports Gallanex.Common.DocEngine
@@ -248,8 +250,8 @@ Partial Public Class frmSidekick
                 Dim loginForm As New frmLogin(HostFramework, PreferencesStandAlone, LastPadFile)
 
                 If loginForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    PreferencesStandAlone.SetValue("Lastusr", loginForm.UserName)
-                    PreferencesStandAlone.SetValue("Lastpw", loginForm.Password)
+                    PreferencesStandAlone.SetValue("Lastusr", Security.Encrypt(loginForm.UserName))
+                    PreferencesStandAlone.SetValue("Lastpw", Security.Encrypt(loginForm.Password))
                     PreferencesStandAlone.SetValue("LastPadFile", loginForm.getSelectedPadFile)
                     LoadPreferences()
                     ShowUI()

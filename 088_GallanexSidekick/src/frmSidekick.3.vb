@@ -150,7 +150,7 @@ Partial Public Class frmSidekick
                     uipNavigator.SelectedPanel = uiPanelReports
 
                     If usrViewReports Is Nothing Then
-                        usrViewReports = New Gallanex.Common.DocEngine.usrViewReports(Nothing, Me.HostFramework, PreferencesDIT, oDSSubEntities)
+                        usrViewReports = New Gallanex.Common.DocEngine.usrViewReports(Nothing, Me.HostFramework, Nothing, oDSSubEntities, True, [Enum].Parse(GetType(GallanexEnumorators.ProductMode), ProductMode.ToString))
                         usrViewReports.Dock = DockStyle.Fill
                         pnlViewContainer.Controls.Add(usrViewReports)
                         usrViewReports.Visible = True
@@ -162,13 +162,13 @@ Partial Public Class frmSidekick
                         usrViewReports.BringToFront()
                         ' Lets the report view repaint in front before RefreshUI runs.
                         Application.DoEvents()
-                        usrViewReports.RefreshUI()
+                        usrViewReports.RefreshReportsGrid(False)
                     End If
                 Case ViewMode.Notes
                     uipNavigator.SelectedPanel = uiPanelNotes
                     If usrViewNotes Is Nothing Then
-                        usrViewNotes = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
-                        Common.Classes.GallanexEnums.HostApplicationType.AnyApplicationOrNone, Common.Classes.ACTData.ACTTableName.Note, _
+                        usrViewNotes = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
+                        GallanexEnumorators.HostApplicationType.SideKick, Common.Classes.ACTData.ACTTableName.Note, _
                             "Note", PreferencesDIT, True, XMLContactFile, DisconnectedDatabaseName, String.Empty)
                         usrViewNotes.Dock = DockStyle.Fill
                         pnlViewContainer.Controls.Add(usrViewNotes)
@@ -183,8 +183,8 @@ Partial Public Class frmSidekick
                 Case ViewMode.Histories
                     uipNavigator.SelectedPanel = uiPanelHistories
                     If usrViewHistories Is Nothing Then
-                        usrViewHistories = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
-                        Common.Classes.GallanexEnums.HostApplicationType.AnyApplicationOrNone, Common.Classes.ACTData.ACTTableName.History, _
+                        usrViewHistories = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
+                        GallanexEnumorators.HostApplicationType.SideKick, Common.Classes.ACTData.ACTTableName.History, _
                     "History", PreferencesDIT, True, "", DisconnectedDatabaseName, String.Empty)
                         usrViewHistories.Dock = DockStyle.Fill
                         pnlViewContainer.Controls.Add(usrViewHistories)
@@ -204,7 +204,7 @@ Partial Public Class frmSidekick
                     uipNavigator.SelectedPanel = uiPanelCalendar
                     If UsrViewCalendar Is Nothing Then
                         UsrViewCalendar = New UsrViewCalendar(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Standalone, GallanexEnums.EntityTabMode.None, _
-                            UsrViewCalendar.ScheduleMode.Monthly)
+                            UsrViewCalendar.ScheduleMode.MonthView)
                         pnlViewContainer.Controls.Add(UsrViewCalendar)
                         UsrViewCalendar.Visible = True
                         UsrViewCalendar.Name = "UsrViewCalendar"
@@ -218,19 +218,19 @@ Partial Public Class frmSidekick
                     If entityname.ToUpper = "TIMELINE" Then
                         UsrViewCalendar.setViewMode(UsrViewCalendar.ViewMode.Timeline)
                     Else
-                        UsrViewCalendar.setViewMode(UsrViewCalendar.ViewMode.Calendar)
+                        UsrViewCalendar.setViewMode(UsrViewCalendar.ViewMode.Schedule)
                     End If
                     ' Both sides are upper-cased, so the match ignores case. A Nothing entityname
                     ' throws here and is logged by the outer Catch.
                     Select Case entityname.ToUpper
                         Case "Daily".ToUpper
-                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.Daily, True)
+                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.DayView, True)
                         Case "WorkWeek".ToUpper
                             UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.WorkWeek, True)
                         Case "Weekly".ToUpper
-                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.Weekly, True)
+                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.WeekView, True)
                         Case "Monthly".ToUpper
-                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.Monthly, True)
+                            UsrViewCalendar.setScheduleMode(UsrViewCalendar.ScheduleMode.MonthView, True)
                         Case "Today".ToUpper
                             UsrViewCalendar.GoToToday()
                     End Select
@@ -271,8 +271,8 @@ Partial Public Class frmSidekick
                 Case ViewMode.Contacts
                     uipNavigator.SelectedPanel = uiPanelContacts
                     If usrViewContactList Is Nothing Then
-                        usrViewContactList = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
-                    Common.Classes.GallanexEnums.HostApplicationType.AnyApplicationOrNone, Common.Classes.ACTData.ACTTableName.Contact, _
+                        usrViewContactList = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
+                    GallanexEnumorators.HostApplicationType.SideKick, Common.Classes.ACTData.ACTTableName.Contact, _
                 "Contact", PreferencesDIT, True, GetContactFileName, DisconnectedDatabaseName, String.Empty)
                         pnlViewContainer.Controls.Add(usrViewContactList)
                         usrViewContactList.Visible = True
@@ -287,8 +287,8 @@ Partial Public Class frmSidekick
                 Case ViewMode.Groups
                     uipNavigator.SelectedPanel = uiPanelGroups
                     If usrViewGroups Is Nothing Then
-                        usrViewGroups = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
-                        Common.Classes.GallanexEnums.HostApplicationType.AnyApplicationOrNone, Common.Classes.ACTData.ACTTableName.Group, _
+                        usrViewGroups = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
+                        GallanexEnumorators.HostApplicationType.SideKick, Common.Classes.ACTData.ACTTableName.Group, _
                             "Group", PreferencesDIT, True, "", DisconnectedDatabaseName, String.Empty)
                         usrViewGroups.Dock = DockStyle.Fill
                         pnlViewContainer.Controls.Add(usrViewGroups)
@@ -304,8 +304,8 @@ Partial Public Class frmSidekick
                 Case ViewMode.Companies
                     uipNavigator.SelectedPanel = uiPanelCompanies
                     If usrViewCompanies Is Nothing Then
-                        usrViewCompanies = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnums.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
-                        Common.Classes.GallanexEnums.HostApplicationType.AnyApplicationOrNone, Common.Classes.ACTData.ACTTableName.Company, _
+                        usrViewCompanies = New usrViewGeneric(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Lookup, GallanexEnums.EntityTabMode.None, _
+                        GallanexEnumorators.HostApplicationType.SideKick, Common.Classes.ACTData.ACTTableName.Company, _
                             "Company", PreferencesDIT, True, "", DisconnectedDatabaseName, String.Empty)
                         usrViewCompanies.Dock = DockStyle.Fill
                         pnlViewContainer.Controls.Add(usrViewCompanies)

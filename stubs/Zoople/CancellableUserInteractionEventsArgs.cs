@@ -5,5 +5,8 @@ namespace Zoople
     {
         public string InteractionType { get; set; }
         public bool Cancel { get; set; }
+
+        /// <summary>The key of a keyboard action ("onkeydown").</summary>
+        public System.Windows.Forms.KeyEventArgs Keys { get; set; }
     }
 }

@@ -3,5 +3,6 @@ namespace Zoople
 {
     public class SelectionInfoUpdatedEventArgs : System.EventArgs
     {
+        public SelectionStatus SelectionStatus { get; set; } = new SelectionStatus();
     }
 }

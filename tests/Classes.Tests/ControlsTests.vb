@@ -130,4 +130,131 @@ Public Class ControlsTests
         Return Form.Controls.OfType(Of Button)().First(Function(b) b.Text = Text)
     End Function
 
+    ''' <summary>The company-type wizard of the contact-by-type list lists the company fields, keeps the option and the column it was given, and falls back to the first field for a column that is no field.</summary>
+    <Fact>
+    Sub CompanyTypeWizardOffersTheCompanyFieldsAndKeepsTheColumnsGiven()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Using Wizard As New wzdSelectCompanyType(Nothing, Framework, 2, "Company", "No such field", "Company")
+            Dim Fields As New List(Of String)
+            For Each Descriptor As Act.Framework.Companies.CompanyFieldDescriptor In Framework.Companies.GetCompanyFieldDescriptors()
+                Fields.Add(Descriptor.DisplayName)
+            Next
+            Fields.Sort(StringComparer.CurrentCultureIgnoreCase)
+
+            Assert.Equal(2, Wizard.GetCompanyOption)
+            Assert.Equal("Company", Wizard.GetField1Name)
+            Assert.Equal(Fields(0), Wizard.GetField2Name)
+            Assert.Equal(Fields(0), Wizard.GetFieldName)
+        End Using
+    End Sub
+
+    ''' <summary>A toggle switch on a contact's Yes/No field shows the current contact's value and writes a flip back to the record.</summary>
+    <Fact>
+    Sub ToggleSwitchShowsAndWritesTheCurrentContactsYesNoField()
+        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), Data)
+        Using App As New Act.UI.ActApplication
+            App.Show()
+            App.Logon(Data, "Alex Reed", "")
+            Dim Framework As Act.Framework.ActFramework = App.ActFramework
+            Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("Newsletter", "Newsletter", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.YesNo))
+            Framework.Database.UnlockDatabase()
+            Dim Field As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Newsletter", Framework)
+            Dim Dana As Act.Framework.Contacts.Contact = Framework.Contacts.GetContactsByID(Nothing, {New Guid("00000000-0000-0000-0002-000000000002")})(0)
+            Field.SetValue(Dana, True)
+            Field.SetValue(App.ApplicationState.CurrentContact, False)
+
+            Using Toggle As New ToggleSwitch
+                Toggle.TableType = ACTData.ACTTableName.TBL_CONTACT
+                Toggle.ColumnName = "Newsletter"
+                App.ApplicationState.CurrentContact = Dana
+                Assert.True(Toggle.IsOn)
+
+                Toggle.IsOn = False
+                Assert.False(CBool(Field.GetValue(Dana)))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>On the contact detail view, the contacts-by-e-mail list shows the other contacts of the current contact's e-mail domain.</summary>
+    <Fact>
+    Sub ContactsByEmailListShowsTheOtherContactsOfTheDomain()
+        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), Data)
+        Using App As New Act.UI.ActApplication
+            App.Show()
+            App.Logon(Data, "Alex Reed", "")
+            ' The list searches ACT!'s business e-mail column, which the sample data lacks: it is defined and filled here.
+            Dim Framework As Act.Framework.ActFramework = App.ActFramework
+            Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("BUSINESS_EMAIL", "Business E-mail", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.Email))
+            Framework.Database.UnlockDatabase()
+            Dim Business As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("BUSINESS_EMAIL", Framework)
+            Dim Email As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Email", Framework)
+            For Each Contact As Act.Framework.Contacts.Contact In Framework.Contacts.GetContacts(Nothing)
+                Business.SetValue(Contact, Email.GetValue(Contact))
+                Contact.Update()
+            Next
+            App.UIContactManager.ShowDetailView()
+            Using List As New Gallanex.Common.Components.ContactByType
+                List.TableName = ACTData.ACTTableName.Contact
+                List.FieldName = "Email"
+                App.ApplicationState.CurrentContact = App.ActFramework.Contacts.GetContactsByID(Nothing, {New Guid("00000000-0000-0000-0002-000000000003")})(0)
+
+                Dim Grid As DataGridView = List.Controls.OfType(Of DataGridView)().Single()
+                Dim Shown As New List(Of String)
+                For Each Row As DataRow In CType(Grid.DataSource, DataTable).Rows
+                    Shown.Add(Row("fullname").ToString())
+                Next
+                Shown.Sort()
+                Assert.Equal({"Alex Reed", "Dana Moss"}, Shown)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A record form's activities box, once it has the framework, shows the task list view in place of its own bars and grid.</summary>
+    <Fact>
+    Sub ActivitiesBoxShowsTheTaskListView()
+        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), Data)
+        Using App As New Act.UI.ActApplication
+            ' As the host loads the plug-in.
+            CType(New CommonPlugin(), Act.UI.IPlugin).OnLoad(App)
+            App.Show()
+            App.Logon(Data, "Alex Reed", "")
+            Using Form As New Form
+                Dim Box As New CustomControls.AttachedToActivity With {.Name = "AttachedToActivity1"}
+                Form.Controls.Add(Box)
+                Form.Show()
+                Box.HostFramework = App.ActFramework
+
+                Dim View As Control = Box.Controls.Cast(Of Control)().Single(Function(c) c.GetType().Name = "UsrViewTaskList")
+                Assert.True(View.Visible)
+                Assert.Equal(DockStyle.Fill, View.Dock)
+                Assert.False(Box.Controls.Find("GridExActivities", False)(0).Visible)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A layout's folder explorer lists the folders under its start folder and the files of the folder picked.</summary>
+    <Fact>
+    Sub FolderExplorerListsTheFoldersAndTheFilesOfThePickedOne()
+        Dim Root As String = Path.Combine(Path.GetTempPath(), "explorer-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(Root, "Quotes"))
+        File.WriteAllText(Path.Combine(Root, "readme.txt"), "x")
+        File.WriteAllText(Path.Combine(Root, "Quotes", "quote1.txt"), "x")
+        Using Explorer As New CustomControls.BaseControlExplorer
+            Explorer.StartupPath = Root
+            Dim Tree As TreeView = CType(Explorer.Controls.Find("tvFolders", True)(0), TreeView)
+            Dim Files As ListView = CType(Explorer.Controls.Find("lvFiles", True)(0), ListView)
+            Assert.Equal(Root, Explorer.CurrentPath)
+            Assert.Equal({"readme.txt"}, Files.Items.Cast(Of ListViewItem)().Select(Function(f) f.Text).ToArray())
+
+            Tree.SelectedNode = Assert.Single(Tree.Nodes(0).Nodes.Cast(Of TreeNode)())
+            Assert.Equal(Path.Combine(Root, "Quotes"), Explorer.CurrentPath)
+            Assert.Equal({"quote1.txt"}, Files.Items.Cast(Of ListViewItem)().Select(Function(f) f.Text).ToArray())
+        End Using
+    End Sub
+
 End Class

@@ -49,6 +49,7 @@ Public Class TaskListTests
                     Shown.Add(CStr(Row("ACTIVITY Regarding")))
                 Next
                 Assert.Equal(New String() {"Follow up on quote"}, Shown.ToArray())
+                Assert.Equal(Shown.Count, Grid(TaskList, "GridExActivities").RecordCount)
             End Using
         Finally
             App.Close()

@@ -29,6 +29,18 @@ namespace CustomAIControls
         public string EventName { get; set; }
         public Enumerators.AiDesignMode EventType { get; set; }
 
+        /// <summary>The layout entry the button was made from (ButtonLayoutInfo), and the settings it keeps.</summary>
+        public System.Guid ID { get; set; }
+        public string LayoutName { get; set; }
+        public string EntityType { get; set; }
+        public string TableName { get; set; }
+        public string TriggerFieldName { get; set; }
+        public System.Guid UserID { get; set; }
+        public string DatabaseName { get; set; }
+        public bool OnNavigate { get; set; }
+        public bool IsActive { get; set; }
+        public PreferencesAI Preferences { get; set; }
+
         /// <summary>The button's name, which is also the text it shows.</summary>
         public string ButtonName
         {

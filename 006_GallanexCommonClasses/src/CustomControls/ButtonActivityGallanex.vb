@@ -12,7 +12,7 @@ Imports Act.Framework.MutableEntities
 #End Region
 
 Namespace CustomControls
-Public Class ButtonActivityGallanex
+Partial Public Class ButtonActivityGallanex
     Inherits ButtonGallanex
 
 #Region " Button Code "

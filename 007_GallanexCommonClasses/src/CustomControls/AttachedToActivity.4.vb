@@ -340,11 +340,11 @@ Partial Public Class AttachedToActivity
     Private Function UpdateActivityExtendedFields(ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityDataMode As GallanexEnumorators.EntityDataMode, ByVal Activity As Act.Framework.Activities.Activity) As Boolean
         Try
 
-            Dim xEntity As CustomSubEntityGallanex = CustomSubEntityRelations.setActivityExtenedEntity(Me.HostFramework, EntityDataMode, Activity, EntityManagerExtended, EntityManagerRelation)
+            Dim xEntity As CustomSubEntityGallanex = CustomSubEntityRelations.setActivityExtenedEntity(CommonPlugin.ACTAPP, Me.HostFramework, EntityDataMode, Activity, EntityManagerExtended, EntityManagerRelation)
             ' Zero leaves "Activity Billable Increment" untouched, so an existing value is never
             ' overwritten with zero from here.
             If _BillIncements <> 0 Then
-                CustomSubEntityRelations.setActivityExtendedValue(HostFramework, EntityDataMode, "Activity Billable Increment", _
+                CustomSubEntityRelations.setActivityExtendedValue(CommonPlugin.ACTAPP, HostFramework, EntityDataMode, "Activity Billable Increment", _
                                                             Activity, _BillIncements, xEntity, EntityManagerExtended, EntityManagerRelation)
             End If
 

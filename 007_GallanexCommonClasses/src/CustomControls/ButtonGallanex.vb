@@ -192,7 +192,7 @@ Namespace CustomControls
     ''' schedules a new activity.
     ''' </summary>
     <System.Drawing.ToolboxBitmap(GetType(System.Windows.Forms.Button))> _
-    Public Class ButtonActivityGallanex
+    Partial Public Class ButtonActivityGallanex
         Inherits ButtonGallanex
         '================================================================
         ' Custom control property
@@ -362,47 +362,7 @@ Namespace CustomControls
 
 
 #Region "Constructors"
-        ''' --------------------------------------------------------------------
-        ''' <summary>
-        ''' Sub New
-        ''' </summary>
-        ''' --------------------------------------------------------------------
-        Public Sub New()
-            MyBase.New()
-
-            '=========================================
-            Me.UseVisualStyleBackColor = True
-            ' None keeps a click from setting the form's DialogResult, so running the script does
-            ' not close a modal form.
-            Me.DialogResult = DialogResult.None
-            ' The base Text setter is used, so ButtonText keeps its fallback to Text.
-            MyBase.Text = "Create History"
-            Me.Width = 140
-            Me.Height = 30
-
-            '==========================================
-            If Me.DesignMode Then
-                ' Resource names must match the embedded names exactly. If a name is wrong,
-                ' GetManifestResourceStream returns Nothing and the Bitmap constructor throws.
-                imgNotEnabled = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Gallanex.Common.Classes.ButtonMarker_RedON.bmp"))
-                imgNotVisible = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Gallanex.Common.Classes.ButtonMarker_BlueON.bmp"))
-                ' Fuchsia pixels become transparent, so only the marker shape shows over the
-                ' button.
-                imgNotEnabled.MakeTransparent(System.Drawing.Color.Fuchsia)
-                imgNotVisible.MakeTransparent(System.Drawing.Color.Fuchsia)
-                Me.SetStyle(ControlStyles.UserPaint, True)
-                ' MyPaint is attached only here, after both bitmaps are loaded, so it never runs
-                ' with an empty image.
-                AddHandler Me.Paint, AddressOf MyPaint
-            End If
-
-
-            ' This is only a default, assigned before the designer applies any stored value, which
-            ' then replaces it. Lines are joined with vbCr only, not vbCrLf, so keep that in mind
-            ' when editing or comparing stored scripts.
-            Me.ACTCodeSnippet = "'--------------------------------------------------" & vbCr & "' Attach a file" & vbCr & "'--------------------------------------------------" & vbCr & " Dim aActivityType As ACT.Framework.Activities.ActivityType = HostFramework.Activities.GetActivityType(0)" & vbCr & "HostApplication.UIActivityManager.ScheduleNewActivity(aActivityType)"
-
-        End Sub
+        ' New and the click (which schedules the activity set by the Activity_* properties) are in 006's part of this class.
 
         ''' --------------------------------------------------------------------
         ''' <summary>
@@ -439,30 +399,6 @@ Namespace CustomControls
             End Try
         End Sub
 
-        'Runs the code as defined
-        '------------------------
-        Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
-
-            If Not Me.DesignMode Then
-                Try
-
-
-                    ' A new runner is created on every click and given the current form and host
-                    ' objects.
-                    Dim vbCompilerServices As New CompilerDynamicVB(HostApplication, HostFramework, Me.FindForm)
-
-                    ' If the snippet was set to Nothing, ToString throws and is logged like any
-                    ' other script failure.
-                    vbCompilerServices.Run(Me.ACTCodeSnippet.ToString, False, True, Me.FindForm)
-                Catch ex As Exception
-                    ' Script errors are logged under "RunCode" and not rethrown, so a failing
-                    ' script leaves the form open and usable.
-                    LogError.Write(ex, "RunCode")
-                End Try
-            End If
-
-
-        End Sub
 
         Private _ACTFieldType As Framework.Database.FieldDataType
 

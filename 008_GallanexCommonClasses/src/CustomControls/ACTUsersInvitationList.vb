@@ -21,7 +21,7 @@ Namespace CustomControls
 <ToolboxBitmap(GetType(DataGridView))> _
 <System.ComponentModel.Browsable(True)> _
 <Localizable(True)> _
-Public Class ACTUsersInvitationList
+Partial Public Class ACTUsersInvitationList
     Inherits usrAppointmentInvitationStatus
 
     Private _EntityDescriptor As CustomEntityDescriptor

@@ -14,5 +14,6 @@ Namespace CustomControls
         Numeric
         Text
         Varchar
+        [Integer]
     End Enum
 End Namespace

@@ -23,5 +23,6 @@ Namespace CustomControls
         Vista = 16
         CustomImpact2 = 17
         ActBlack = 18
+        Flat = 19
     End Enum
 End Namespace

@@ -30,6 +30,8 @@ Namespace CustomControls
             _UInt16 = 9
             _UInt32 = 10
             _UInt64 = 11
+            ' Views' frmNextNumberEdit names it and no folder declares it: a text of any value (no numeric type).
+            AllValues = 12
         End Enum
 
         Private _ValueType As ValueTypes = ValueTypes._Decimal

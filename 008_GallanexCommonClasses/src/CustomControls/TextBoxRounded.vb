@@ -106,5 +106,16 @@ Namespace CustomControls
                 Return Me.TextBox1.TextLength
             End Get
         End Property
+
+        ''' <summary>The box's text: that of the inner TextBox1 (no ACT! field behind it).</summary>
+        Public Overrides Property Text As String
+            Get
+                If Me.TextBox1 Is Nothing Then Return MyBase.Text
+                Return Me.TextBox1.Text
+            End Get
+            Set(value As String)
+                If Me.TextBox1 Is Nothing Then MyBase.Text = value Else Me.TextBox1.Text = value
+            End Set
+        End Property
     End Class
 End Namespace

@@ -174,7 +174,7 @@ TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTContactTableFiel
             Dim CL As Act.Framework.Contacts.ContactList = _
              CustomSubEntity.GetContactsfromPicker(HostApplication, _
                                                    Me.HostFramework, _
-                                                   EntityBindingSource.Current, Me._ACTEntityContactText, False, False, False)
+                                                   EntityBindingSource.Current, Me._ACTEntityContactText, False, False, False, Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Runtime)
             ' A Nothing list leaves both the links and the text unchanged.
             If CL Is Nothing Then Return
 

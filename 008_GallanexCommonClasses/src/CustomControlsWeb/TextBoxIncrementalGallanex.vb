@@ -629,7 +629,7 @@ Public Class TextBoxIncrementalGallanex
             End If
 
             ' The field is looked up by its alias.
-            Me.ACTFieldDescriptor = Act.Framework.CustomEntities.CustomSubEntity.GetFieldDescriptorByAlias(ACTField, Me.EntityManager)
+            Me.ACTFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias(ACTField, Me.EntityManager)
 
             If Not Me.ACTFieldDescriptor Is Nothing Then
                 SetAttributes.Base_Proccessing(Me.HostFramework, Me, Me.ACTFieldDescriptor, Me.EntityManager, Me.EntityDescriptor)

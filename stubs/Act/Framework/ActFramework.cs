@@ -35,6 +35,9 @@ namespace Act.Framework
         public ActivityResources.ActivityResourceManager ActivityResources { get; private set; }
         /// <summary>The teams of users (calendar teams).</summary>
         public Teams.TeamManager Teams { get; private set; }
+
+        /// <summary>The edition that runs (see LicenseManager).</summary>
+        public Licensing.LicenseManager LicenseManager { get; } = new Licensing.LicenseManager();
         /// <summary>The logged-on user's preferences.</summary>
         public PreferenceManager Preferences { get; private set; }
         /// <summary>The schema's fields (define, refresh).</summary>
@@ -133,7 +136,7 @@ namespace Act.Framework
             Preferences = new PreferenceManager(this);
             Fields = new Database.FieldDescriptorManager(this);
             Database = new Database.DatabaseManager();
-            ActDatabase = new Database.ActDatabase(CurrentDatabase);
+            ActDatabase = new Database.ActDatabase(CurrentDatabase, databaseFile);
             Features = new Features.FeatureManager(this);
         }
 

@@ -14,7 +14,7 @@ namespace Act.Framework
 
         internal bool PassesRecord(Record record) { return field == null || Passes(record.Get(field.ColumnName)); }
 
-        public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual }
+        public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual, None }
 
         public Operation Comparison { get; private set; }
         public object Value { get; private set; }

@@ -88,6 +88,14 @@ namespace Act.UI
                         catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".Current" + entity + "Changed: " + ex.Message); }
                 if (entity == "Opportunity" && CurrentOpportunityPresentationChanged != null) CurrentOpportunityPresentationChanged(this, EventArgs.Empty);
             };
+            ApplicationState.ListChanged += delegate (string entity)
+            {
+                EventHandler h = entity == "Contact" ? CurrentContactListChanged : entity == "Company" ? CurrentCompanyListChanged : CurrentGroupListChanged;
+                if (h != null)
+                    foreach (EventHandler handler in h.GetInvocationList())
+                        try { handler(this, EventArgs.Empty); }
+                        catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".Current" + entity + "ListChanged: " + ex.Message); }
+            };
             ApplicationState.CurrentChanging += delegate (string entity)
             {
                 if (entity == "Opportunity" && CurrentOpportunityChanging != null) CurrentOpportunityChanging(this, EventArgs.Empty);
@@ -115,6 +123,7 @@ namespace Act.UI
             string[][] items =
             {
                 new[] { "file", "&File", "print:Print...", "printcurrentwindow:Print Current Screen...", "printselected:Print Selected...", "exit:E&xit" },
+                new[] { "edit", "&Edit" },
                 new[] { "view", "&View", "contacts:Contacts", "contactlist:Contact List", "companies:Companies", "groups:Groups", "opportunities:Opportunity List", "calendarday:Daily Calendar", "calendarweek:Weekly Calendar", "calendarmonth:Monthly Calendar", "tasklist:Task List", "home:Home", "dashboard:Dashboard" },
                 new[] { "lookup", "&Lookup", "allcontacts:All Contacts", "advanced:Advanced Query..." },
                 new[] { "write", "&Write", "mailmerge:Mail Merge..." },
@@ -258,6 +267,10 @@ namespace Act.UI
 
         /// <summary>Raised when the current contact, company, group or opportunity becomes another record.</summary>
         public event EventHandler CurrentContactChanged;
+        /// <summary>Raised when the current contact, company or group lookup becomes another list.</summary>
+        public event EventHandler CurrentContactListChanged;
+        public event EventHandler CurrentCompanyListChanged;
+        public event EventHandler CurrentGroupListChanged;
         public event EventHandler CurrentCompanyChanged;
         public event EventHandler CurrentGroupChanged;
         public event EventHandler CurrentOpportunityChanged;
@@ -341,7 +354,10 @@ namespace Act.UI
                 foreach (ViewEventHandler handler in ViewLoaded.GetInvocationList())
                     try { handler(this, new ViewEventArgs(view)); }
                     catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".ViewLoaded: " + ex.Message); }
-            if (CurrentViewChanged != null) CurrentViewChanged(this, EventArgs.Empty);
+            if (CurrentViewChanged != null)
+                foreach (EventHandler handler in CurrentViewChanged.GetInvocationList())
+                    try { handler(this, EventArgs.Empty); }
+                    catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".CurrentViewChanged: " + ex.Message); }
         }
 
         private void SetView(ActView view)

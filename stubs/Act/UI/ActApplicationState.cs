@@ -29,7 +29,12 @@ namespace Act.UI
         }
 
         /// <summary>The companies, groups and opportunities of their current lookups (none until one is made).</summary>
-        public Act.Framework.Companies.CompanyList CurrentCompanyList { get; set; }
+        public Act.Framework.Companies.CompanyList CurrentCompanyList { get { return companyList; } set { companyList = value; if (ListChanged != null) ListChanged("Company"); } }
+        private Act.Framework.Companies.CompanyList companyList;
+
+        /// <summary>Raised with the entity's name ("Contact", "Company", "Group") when its current list becomes
+        /// another one; the main window raises its Current...ListChanged events.</summary>
+        internal event System.Action<string> ListChanged;
 
         /// <summary>The current company lookup (a UILookupManager.SimpleCompanyQuery or a query of another kind).</summary>
         public object CurrentCompanyQuery { get; set; }
@@ -47,11 +52,27 @@ namespace Act.UI
         {
             get { return company == null ? new Act.Framework.Companies.CompanyList() : new Act.Framework.Companies.CompanyList(new[] { company }); }
         }
-        public Act.Framework.Groups.GroupList CurrentGroupList { get; internal set; }
-        public Act.Framework.Opportunities.OpportunityList CurrentOpportunities { get; internal set; }
+        public Act.Framework.Groups.GroupList CurrentGroupList { get { return groupList; } set { groupList = value; if (ListChanged != null) ListChanged("Group"); } }
+        private Act.Framework.Groups.GroupList groupList;
+        public Act.Framework.Opportunities.OpportunityList CurrentOpportunities { get; set; }
+
+        /// <summary>The current group lookup (a UILookupManager.SimpleGroupQuery or a GroupLookup).</summary>
+        public object CurrentGroupQuery { get; set; }
+
+        /// <summary>The current opportunity lookup (a UILookupManager.SimpleOpportunityQuery or an OpportunityLookup).</summary>
+        public object CurrentOpportunityQuery { get; set; }
+
+        /// <summary>Makes a list of opportunities the current opportunity lookup (its first one the current opportunity).</summary>
+        public void SetCurrentOpportunityList(Act.Framework.Opportunities.OpportunityList list, object query)
+        {
+            CurrentOpportunities = list;
+            CurrentOpportunityQuery = query;
+            if (list != null && list.Count > 0) CurrentOpportunity = list[0];
+        }
 
         /// <summary>The contacts of the current lookup.</summary>
-        public Act.Framework.Contacts.ContactList CurrentContactList { get; internal set; }
+        public Act.Framework.Contacts.ContactList CurrentContactList { get { return contactList; } internal set { contactList = value; if (ListChanged != null) ListChanged("Contact"); } }
+        private Act.Framework.Contacts.ContactList contactList;
 
         /// <summary>The current lookup: a UILookupManager.SimpleContactQuery or a ContactLookup.</summary>
         public object CurrentContactQuery { get; internal set; }

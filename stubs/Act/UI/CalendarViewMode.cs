@@ -5,6 +5,6 @@ namespace Act.UI
     {
         Day, Week, WorkWeek, Month,
         // The names other SDK versions give the same spans.
-        Daily = Day, Weekly = Week, Monthly = Month
+        Daily = Day, Weekly = Week, Monthly = Month, DayView = Day, WeekView = Week, MonthView = Month
     }
 }

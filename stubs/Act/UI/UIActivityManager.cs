@@ -13,6 +13,21 @@ namespace Act.UI
             app.ShowView("Act.UI.ICalendarView");
         }
 
+        /// <summary>ACT!'s Manage Resources window: the database's activity resources, listed.</summary>
+        public void ManageResources(string name)
+        {
+            using (System.Windows.Forms.Form form = new System.Windows.Forms.Form())
+            {
+                form.Text = "Manage Resources";
+                System.Windows.Forms.ListBox list = new System.Windows.Forms.ListBox();
+                list.Dock = System.Windows.Forms.DockStyle.Fill;
+                if (app.ActFramework.IsLoggedOn)
+                    foreach (Act.Framework.ActivityResources.ActivityResource r in app.ActFramework.ActivityResources.GetResources()) list.Items.Add(r);
+                form.Controls.Add(list);
+                form.ShowDialog(app);
+            }
+        }
+
         /// <summary>Raised after the calendar shows a day, week, work week or month.</summary>
         public event System.EventHandler OnViewDayCalendar;
         public event System.EventHandler OnViewWeekCalendar;
@@ -50,6 +65,20 @@ namespace Act.UI
             }
             a.ActivityContacts = new Act.Framework.Activities.ActivityContactCollection(contacts);
             a.Update();
+        }
+
+        /// <summary>Schedules an activity of this type with the current contact from start to end with these details, as the
+        /// schedule dialog does when its defaults are accepted (OK), and saves it.</summary>
+        public System.Windows.Forms.DialogResult ScheduleNewActivity(Act.Framework.Activities.ActivityType type, System.DateTime start, System.DateTime end, string details)
+        {
+            if (type == null) throw new System.ArgumentNullException("type");
+            Act.Framework.Activities.ActivityTemplate a = app.ActFramework.Activities.CreateActivity(type, start, end);
+            a.Details = details ?? "";
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> current = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            if (app.ApplicationState.CurrentContact != null) current.Add(app.ApplicationState.CurrentContact);
+            a.ActivityContacts = new Act.Framework.Activities.ActivityContactCollection(new Act.Framework.Contacts.ContactList(current));
+            a.Update();
+            return System.Windows.Forms.DialogResult.OK;
         }
 
         /// <summary>Schedules an activity of this type with the current contact from start to end on this user's calendar.</summary>

@@ -19,5 +19,16 @@ namespace Act.UI
             app.ApplicationState.CurrentContact = contact;
             ShowDetailView();
         }
+
+        /// <summary>A new contact, shown in the contact detail view.</summary>
+        public void CreateContact() { ShowContact(app.ActFramework.Contacts.CreateContact()); }
+
+        /// <summary>A copy of the contact's fields as a new contact, written and shown (the current contact
+        /// is the one the copy replaces on screen).</summary>
+        public void DuplicateContact(Act.Framework.Contacts.Contact contact, Act.Framework.Contacts.Contact current)
+        {
+            if (contact == null) throw new System.ArgumentNullException("contact");
+            ShowContact(new Act.Framework.Contacts.Contact(contact.CopyRecord()));
+        }
     }
 }

@@ -12,11 +12,11 @@ namespace Act.UI
         internal UINoteManager(ActApplication app) { this.app = app; }
 
         /// <summary>The Insert Note window: the text typed is written (OK) as a note of the current contact,
-        /// dated now; without a current contact nothing is asked.</summary>
-        public void InsertNote()
+        /// dated now; without a current contact nothing is asked. True where a note was written.</summary>
+        public bool InsertNote()
         {
             Act.Framework.Contacts.Contact contact = app.ApplicationState.CurrentContact;
-            if (contact == null) return;
+            if (contact == null) return false;
             using (Form dialog = new Form())
             {
                 TextBox text = new TextBox { Multiline = true, Dock = DockStyle.Fill, ScrollBars = ScrollBars.Vertical };
@@ -27,8 +27,9 @@ namespace Act.UI
                 dialog.Controls.Add(text);
                 dialog.Controls.Add(ok);
                 dialog.AcceptButton = ok;
-                if (dialog.ShowDialog(app) != DialogResult.OK || text.Text.Trim().Length == 0) return;
+                if (dialog.ShowDialog(app) != DialogResult.OK || text.Text.Trim().Length == 0) return false;
                 app.ActFramework.Notes.CreateNote(null, text.Text, DateTime.Now, false, contact).Update();
+                return true;
             }
         }
 

@@ -14,5 +14,23 @@ namespace Act.UI
 
         /// <summary>Makes the opportunity the current one and shows it in the opportunity view.</summary>
         public void ShowOpportunity(Act.Framework.Opportunities.Opportunity opportunity) { app.ApplicationState.CurrentOpportunity = opportunity; app.ShowView("Act.UI.IOpportunityView"); }
+
+        /// <summary>A new opportunity of that name, made the current one and shown in the opportunity view.</summary>
+        public void NewOpportunity(string name)
+        {
+            Act.Framework.Opportunities.Opportunity opportunity = app.ActFramework.Opportunities.CreateOpportunity();
+            opportunity.Name = name ?? "";
+            ShowOpportunity(opportunity);
+        }
+
+        /// <summary>Shows the current opportunity in the opportunity view.</summary>
+        public void ShowDetailView() { app.ShowView("Act.UI.IOpportunityView"); }
+
+        /// <summary>A copy of the opportunity (its fields, contacts and products' links), written and shown.</summary>
+        public void DuplicateOpportunity(Act.Framework.Opportunities.Opportunity opportunity)
+        {
+            if (opportunity == null) throw new System.ArgumentNullException("opportunity");
+            ShowOpportunity(new Act.Framework.Opportunities.Opportunity(opportunity.CopyRecord()));
+        }
     }
 }

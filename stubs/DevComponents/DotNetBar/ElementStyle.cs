@@ -5,6 +5,7 @@ namespace DevComponents.DotNetBar
     {
         public eColorSchemePart BackColor2SchemePart { get; set; }
         public System.Drawing.Color BackColor { get; set; }
+        public System.Drawing.Font Font { get; set; }
         /// <summary>The second colour of the background gradient (from BackColor, at BackColorGradientAngle).</summary>
         public System.Drawing.Color BackColor2 { get; set; }
         public System.Drawing.Color BorderBottomColor { get; set; }
@@ -23,6 +24,10 @@ namespace DevComponents.DotNetBar
         public int BorderTopWidth { get; set; }
         public int CornerDiameter { get; set; }
         public eCornerType CornerType { get; set; }
+        public eCornerType CornerTypeBottomLeft { get; set; }
+        public eCornerType CornerTypeBottomRight { get; set; }
+        public eCornerType CornerTypeTopLeft { get; set; }
+        public eCornerType CornerTypeTopRight { get; set; }
         public eStyleTextAlignment TextAlignment { get; set; }
         public eColorSchemePart TextColorSchemePart { get; set; }
         public eStyleTextAlignment TextLineAlignment { get; set; }

@@ -40,6 +40,28 @@ namespace DevComponents.DotNetBar
         }
 
         public WizardPageCollection WizardPages { get; private set; }
+
+        /// <summary>The widths of the Back, Next, Finish and Cancel buttons, laid out left to right in the footer.</summary>
+        public int BackButtonWidth { get { return back.Width; } set { back.Width = value; LayoutButtons(); } }
+        public int NextButtonWidth { get { return next.Width; } set { next.Width = value; LayoutButtons(); } }
+        public int FinishButtonWidth { get { return finish.Width; } set { finish.Width = value; LayoutButtons(); } }
+        public int CancelButtonWidth { get { return cancel.Width; } set { cancel.Width = value; LayoutButtons(); } }
+
+        /// <summary>The height of the footer's buttons.</summary>
+        public int ButtonHeight
+        {
+            get { return back.Height; }
+            set { foreach (var b in new[] { back, next, finish, cancel }) b.Height = value; footer.Height = System.Math.Max(footer.Height, value + 16); }
+        }
+
+        /// <summary>Whether a Help button shows; this footer has none, so the value is only kept.</summary>
+        public bool HelpButtonVisible { get; set; }
+
+        private void LayoutButtons()
+        {
+            int x = 0;
+            foreach (var b in new[] { back, next, finish, cancel }) { b.Left = x; x += b.Width + 6; }
+        }
         public eWizardStyle ButtonStyle { get; set; }
         public int FinishButtonTabIndex { get { return finish.TabIndex; } set { finish.TabIndex = value; } }
         public string FinishButtonText { get { return finish.Text; } set { finish.Text = value; } }
@@ -74,6 +96,8 @@ namespace DevComponents.DotNetBar
             for (int i = 0; i < WizardPages.Count; i++) WizardPages[i].Visible = i == index;
             selected = index;
             title.Text = WizardPages[index].PageTitle;
+            System.Windows.Forms.Form form = FindForm();
+            if (form != null && !string.IsNullOrEmpty(WizardPages[index].FormCaption)) form.Text = WizardPages[index].FormCaption;
             UpdateButtons();
             WizardPages[index].RaiseAfterPageDisplayed();
         }

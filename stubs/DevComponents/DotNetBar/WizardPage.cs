@@ -14,6 +14,8 @@ namespace DevComponents.DotNetBar
 
         public bool AntiAlias { get; set; }
         public string PageTitle { get; set; }
+        /// <summary>The caption the wizard's form takes while this page shows.</summary>
+        public string FormCaption { get; set; }
         public string PageDescription { get; set; }
 
         public eWizardButtonState NextButtonEnabled { get { return next; } set { next = value; Changed(); } }

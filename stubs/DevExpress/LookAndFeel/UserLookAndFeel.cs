@@ -9,6 +9,9 @@ namespace DevExpress.LookAndFeel
         /// <summary>The skin's name, as set.</summary>
         public string SkinName { get; set; }
 
+        /// <summary>The colour that tints the skin (Empty: none).</summary>
+        public System.Drawing.Color SkinMaskColor { get; set; }
+
         /// <summary>True: drawn in the Windows theme.</summary>
         public bool UseWindowsXPTheme { get; set; }
 

@@ -42,6 +42,13 @@ namespace DevExpress.Utils
             set { font = value; Options.UseFont = value != null; }
         }
 
+        /// <summary>Draws the text in the rectangle with the appearance's font and fore colour.</summary>
+        public void DrawString(DevExpress.Utils.Drawing.GraphicsCache cache, string text, System.Drawing.Rectangle bounds)
+        {
+            System.Windows.Forms.TextRenderer.DrawText(cache.Graphics, text, font ?? System.Windows.Forms.Control.DefaultFont, bounds,
+                foreColor.IsEmpty ? System.Drawing.SystemColors.ControlText : foreColor, System.Windows.Forms.TextFormatFlags.VerticalCenter | System.Windows.Forms.TextFormatFlags.EndEllipsis);
+        }
+
         /// <summary>Takes the other appearance's colours, font, text layout and which of them are in use.</summary>
         public void Assign(AppearanceObject source)
         {

@@ -6,5 +6,11 @@ namespace DevExpress.XtraCharts
     {
         public DateTimeScaleMode DateTimeScaleMode { get; set; } = DateTimeScaleMode.AutomaticAverage;
         public DateTimeMeasurementUnit DateTimeMeasureUnit { get; set; } = DateTimeMeasurementUnit.Day;
+        public AxisRange Range { get; } = new AxisRange();
+        /// <summary>The date unit the grid lines fall on.</summary>
+        public DateTimeMeasurementUnit DateTimeGridAlignment { get; set; } = DateTimeMeasurementUnit.Day;
+
+        /// <summary>The panes the axis shows in, as the designer writes them ("-1": the default pane).</summary>
+        public string VisibleInPanesSerializable { get; set; }
     }
 }

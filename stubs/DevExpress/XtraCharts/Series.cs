@@ -2,7 +2,7 @@
 // data member of its arguments, how the arguments are scaled and how values are summarised.
 namespace DevExpress.XtraCharts
 {
-    public class Series
+    public class Series : SeriesBase
     {
         public Series() { }
         public Series(string name, ViewType viewType) { Name = name; ViewType = viewType; }
@@ -16,9 +16,13 @@ namespace DevExpress.XtraCharts
         public string SummaryFunction { get; set; }
         public bool ShowInLegend { get; set; } = true;
         public ScaleType ValueScaleType { get; set; }
-        public ValueDataMemberCollection ValueDataMembers { get; } = new ValueDataMemberCollection();
         public PointOptions PointOptions { get; } = new PointOptions();
         public PointOptions LegendPointOptions { get; } = new PointOptions();
+        /// <summary>The filters on the chart's data rows that the series shows.</summary>
+        public DataFilterCollection DataFilters { get; } = new DataFilterCollection();
+
+        /// <summary>Shows the series in another view.</summary>
+        public void ChangeView(ViewType viewType) { ViewType = viewType; }
 
         /// <summary>The view of the series' ViewType.</summary>
         public SeriesViewBase View { get { return new SeriesViewBase(ViewType); } }

@@ -4,5 +4,8 @@ namespace DevExpress.XtraCharts
     public class SeriesBase
     {
         public SeriesLabelBase Label { get; set; } = new SeriesLabelBase();
+
+        /// <summary>The data members of the series' values.</summary>
+        public ValueDataMemberCollection ValueDataMembers { get; } = new ValueDataMemberCollection();
     }
 }

@@ -7,6 +7,9 @@ namespace DevExpress.XtraCharts
 
         public ViewType ViewType { get; }
 
+        /// <summary>The view's type name, e.g. BarSeriesView.</summary>
+        public string TypeNameSerializable { get { return ViewType + "SeriesView"; } }
+
         public override string ToString() { return ViewType.ToString(); }
     }
 }

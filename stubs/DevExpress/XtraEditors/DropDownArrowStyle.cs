@@ -7,6 +7,7 @@ namespace DevExpress.XtraEditors
         Default,
         Show,
         Hide,
+        Hidden,
         SplitButton
     }
 }

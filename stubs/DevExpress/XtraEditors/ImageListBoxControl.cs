@@ -9,6 +9,24 @@ namespace DevExpress.XtraEditors
 
         public void EndInit() { EndUpdate(); }
 
+        private Controls.ImageListBoxItemCollection items;
+
+        /// <summary>The list's items (Add(value, imageIndex) adds an ImageListBoxItem).</summary>
+        public new Controls.ImageListBoxItemCollection Items { get { return items ?? (items = new Controls.ImageListBoxItemCollection(this)); } }
+
+        private DevExpress.XtraEditors.Controls.BorderStyles borderStyle;
+
+        /// <summary>The border, as DevExpress names it: none, or the list box's single line.</summary>
+        public new DevExpress.XtraEditors.Controls.BorderStyles BorderStyle
+        {
+            get { return borderStyle; }
+            set
+            {
+                borderStyle = value;
+                base.BorderStyle = value == DevExpress.XtraEditors.Controls.BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : System.Windows.Forms.BorderStyle.FixedSingle;
+            }
+        }
+
         /// <summary>The images the items' ImageIndex points into.</summary>
         public System.Windows.Forms.ImageList ImageList { get; set; }
 

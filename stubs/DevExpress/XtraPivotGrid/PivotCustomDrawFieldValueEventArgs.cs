@@ -9,5 +9,9 @@ namespace DevExpress.XtraPivotGrid
         public System.Drawing.Graphics Graphics { get; set; }
         public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
         public bool Handled { get; set; }
+        /// <summary>The Graphics with its brushes.</summary>
+        public DevExpress.Utils.Drawing.GraphicsCache GraphicsCache { get; set; }
+        /// <summary>The cell's caption and where it goes.</summary>
+        public DevExpress.Utils.Drawing.HeaderObjectInfoArgs Info { get; set; }
     }
 }

@@ -29,6 +29,126 @@ namespace DevExpress.XtraPivotGrid
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
         public PivotGridOptionsView OptionsView { get; } = new PivotGridOptionsView();
 
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+
+        /// <summary>The stand-in draws and prints no pivot tables: no print preview.</summary>
+        public bool IsPrintingAvailable { get { return false; } }
+
+        public void ShowPrintPreview() { throw new System.NotSupportedException("The pivot grid stand-in has no print preview."); }
+
+        /// <summary>The grid as it shows on screen, as a PNG image.</summary>
+        public void ExportToImage(string path)
+        {
+            using (var bmp = new System.Drawing.Bitmap(System.Math.Max(Width, 1), System.Math.Max(Height, 1)))
+            {
+                DrawToBitmap(bmp, new System.Drawing.Rectangle(0, 0, bmp.Width, bmp.Height));
+                bmp.Save(path, System.Drawing.Imaging.ImageFormat.Png);
+            }
+        }
+
+        /// <summary>The data source's rows of the grid's fields as an HTML table.</summary>
+        public void ExportToHtml(string path) { System.IO.File.WriteAllText(path, DataHtml(), System.Text.Encoding.UTF8); }
+
+        public void ExportToMht(string path)
+        {
+            System.IO.File.WriteAllText(path, "MIME-Version: 1.0\r\nContent-Type: text/html; charset=\"utf-8\"\r\n\r\n" + DataHtml(), System.Text.Encoding.UTF8);
+        }
+
+        /// <summary>The data as a rich-text table (one line a row, cells by tabs).</summary>
+        public void ExportToRtf(string path)
+        {
+            var sb = new System.Text.StringBuilder("{\\rtf1\\ansi ");
+            foreach (string[] row in DataRows()) sb.Append(string.Join("\\tab ", System.Array.ConvertAll(row, s => s.Replace("\\", "\\\\").Replace("{", "\\{").Replace("}", "\\}")))).Append("\\par ");
+            System.IO.File.WriteAllText(path, sb.Append("}").ToString());
+        }
+
+        public void ExportToPdf(string path) { throw new System.NotSupportedException("The pivot grid stand-in writes no PDF."); }
+        public void ExportToXls(string path) { throw new System.NotSupportedException("The pivot grid stand-in writes no Excel file."); }
+        public void ExportToXlsx(string path) { throw new System.NotSupportedException("The pivot grid stand-in writes no Excel file."); }
+
+        // The field names and the data source's rows of those columns.
+        private System.Collections.Generic.List<string[]> DataRows()
+        {
+            var columns = new System.Collections.Generic.List<string>();
+            foreach (PivotGridField f in Fields) columns.Add(f.FieldName ?? "");
+            var rows = new System.Collections.Generic.List<string[]> { columns.ToArray() };
+            System.Data.DataTable table = DataSource as System.Data.DataTable ?? (DataSource is System.Data.DataView ? ((System.Data.DataView)DataSource).ToTable() : null);
+            if (table == null && DataSource is System.Data.DataSet && ((System.Data.DataSet)DataSource).Tables.Count > 0) table = ((System.Data.DataSet)DataSource).Tables[0];
+            if (table == null) return rows;
+            foreach (System.Data.DataRow r in table.Rows)
+                rows.Add(columns.ConvertAll(c => table.Columns.Contains(c) ? System.Convert.ToString(r[c]) : "").ToArray());
+            return rows;
+        }
+
+        private string DataHtml()
+        {
+            var sb = new System.Text.StringBuilder("<html><body><table border=\"1\">");
+            foreach (string[] row in DataRows())
+            {
+                sb.Append("<tr>");
+                foreach (string c in row) sb.Append("<td>").Append(System.Net.WebUtility.HtmlEncode(c)).Append("</td>");
+                sb.Append("</tr>");
+            }
+            return sb.Append("</table></body></html>").ToString();
+        }
+
+        public PivotGridOptionsMenu OptionsMenu { get; } = new PivotGridOptionsMenu();
+        public PivotGridOptionsCustomization OptionsCustomization { get; } = new PivotGridOptionsCustomization();
+        public System.Collections.Generic.List<PivotGridGroup> Groups { get; } = new System.Collections.Generic.List<PivotGridGroup>();
+        public System.Collections.Generic.List<PivotGridStyleFormatCondition> FormatConditions { get; } = new System.Collections.Generic.List<PivotGridStyleFormatCondition>();
+
+        /// <summary>Raised when BestFit changes a field's width.</summary>
+        public event System.EventHandler<PivotFieldEventArgs> FieldWidthChanged;
+
+        /// <summary>The fields of an area, in their order there.</summary>
+        public System.Collections.Generic.List<PivotGridField> GetFieldsByArea(PivotArea area)
+        {
+            var list = Fields.FindAll(f => f.Area == area);
+            list.Sort((a, b) => a.AreaIndex.CompareTo(b.AreaIndex));
+            return list;
+        }
+
+        public PivotGridCells Cells { get { return new PivotGridCells(this); } }
+
+        // Where the header areas lie (DevExpress keeps it non-public; callers read it by reflection).
+        internal ViewInfo.PivotGridViewInfo ViewInfo { get { return new ViewInfo.PivotGridViewInfo(this); } }
+
+        /// <summary>Sets each field's width to that of its caption, raising FieldWidthChanged for those that change.</summary>
+        public void BestFit()
+        {
+            foreach (PivotGridField f in Fields)
+            {
+                int w = System.Windows.Forms.TextRenderer.MeasureText(f.Caption ?? f.FieldName ?? "", Font).Width + 20;
+                if (w == f.Width) continue;
+                f.Width = w;
+                FieldWidthChanged?.Invoke(this, new PivotFieldEventArgs(f));
+            }
+        }
+
+        /// <summary>The stand-in shows no expanded field values: nothing to collapse.</summary>
+        public void CollapseAll() { }
+
+        /// <summary>Shows the field list in the control: each field's caption under its area, in area order.</summary>
+        public void FieldsCustomization(System.Windows.Forms.Control parent)
+        {
+            var list = new System.Windows.Forms.ListBox { Dock = System.Windows.Forms.DockStyle.Fill, IntegralHeight = false };
+            foreach (PivotArea area in new[] { PivotArea.FilterArea, PivotArea.ColumnArea, PivotArea.RowArea, PivotArea.DataArea })
+            {
+                list.Items.Add(area.ToString());
+                foreach (PivotGridField f in GetFieldsByArea(area)) list.Items.Add("    " + (f.Caption ?? f.FieldName));
+            }
+            parent.Controls.Clear();
+            parent.Controls.Add(list);
+        }
+
+        // The data source as a table (a DataTable, DataView or the first table of a DataSet), or null.
+        internal System.Data.DataTable DataTable()
+        {
+            System.Data.DataTable table = DataSource as System.Data.DataTable ?? (DataSource is System.Data.DataView ? ((System.Data.DataView)DataSource).ToTable() : null);
+            if (table == null && DataSource is System.Data.DataSet && ((System.Data.DataSet)DataSource).Tables.Count > 0) table = ((System.Data.DataSet)DataSource).Tables[0];
+            return table;
+        }
+
         public void BeginInit() { }
         public void EndInit() { }
 

@@ -13,5 +13,11 @@ namespace DevExpress.XtraPivotGrid
         public int AreaIndex { get; set; }
         public string Caption { get; set; }
         public string Name { get; set; }
+        /// <summary>How the field summarises its values in the data area.</summary>
+        public DevExpress.Data.PivotGrid.PivotSummaryType SummaryType { get; set; }
+        /// <summary>How the field groups its values (dates by month, ...).</summary>
+        public PivotGroupInterval GroupInterval { get; set; }
+        /// <summary>The width of the field's column, in pixels.</summary>
+        public int Width { get; set; } = 100;
     }
 }

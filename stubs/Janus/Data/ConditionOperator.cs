@@ -17,6 +17,13 @@ namespace Janus.Data
         IsEmpty,
         NotIsEmpty,
         IsNull,
-        NotIsNull
+        NotIsNull,
+        NotBetween,
+        /// <summary>The names other versions give Equal and NotEqual.</summary>
+        EqualTo = Equal,
+        NotEqualTo = NotEqual,
+        /// <summary>The value is one of a list (Value1 holds the list).</summary>
+        In = NotBetween + 1,
+        NotIn
     }
 }

@@ -313,7 +313,7 @@ namespace Gallanex.AI
         }
         public string BuildCanonicalMethodsRulesFromScriptType()
         {
-            var type = typeof(Gallanex.AI.Common.Script);
+            var type = typeof(Gallanex.Common.Data.Script);
             var methods = type.GetMethods(BindingFlags.Public | BindingFlags.Static);
 
             var sb = new StringBuilder();

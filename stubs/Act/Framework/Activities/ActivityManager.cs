@@ -365,15 +365,16 @@ namespace Act.Framework.Activities
         /// <summary>What BatchActivityInsertComplete runs: the activities added together.</summary>
         public delegate void BatchActivityInsertDelegate(IActivity[] activities);
 
-        /// <summary>What BatchActivityDeleteComplete and BatchRescheduleComplete run: the keys of the instances changed together.</summary>
-        public delegate void BatchInstancesDelegate(Guid[] instanceKeys);
-
         // ACT! raises these after its batch operations (a series scheduled, several activities deleted or
         // rescheduled at once); the stand-in saves and deletes activities one at a time (the single events above),
         // so these are never raised.
         public event BatchActivityInsertDelegate BatchActivityInsertComplete;
-        public event BatchInstancesDelegate BatchActivityDeleteComplete;
-        public event BatchInstancesDelegate BatchRescheduleComplete;
+        public event BatchActivityDeleteDelegate BatchActivityDeleteComplete;
+        public event BatchActivityRescheduleDelegate BatchRescheduleComplete;
+
+        /// <summary>What BatchActivityDeleteComplete and BatchRescheduleComplete run (the keys of the instances).</summary>
+        public delegate void BatchActivityDeleteDelegate(Guid[] instanceKeys);
+        public delegate void BatchActivityRescheduleDelegate(Guid[] instanceKeys);
 
         public delegate void CustomActivityTypeAddedDelegate(ActivityType activityType);
         public delegate void CustomActivityTypeChangedDelegate(ActivityType activityType, string origName);

@@ -60,6 +60,12 @@ namespace Act.Framework.Activities
         public Guid AccessorId { get { return Record.Get("OrganizerID", Guid.Empty); } }
         public string AccessorName { get { var o = Organizer; return o == null ? "" : o.Name; } }
         public Guid OrganizeUserId { get { return AccessorId; } }
+
+        /// <summary>The user who made the activity (its organizer in the data file).</summary>
+        public Guid CreateUserId { get { return Record.Get("CreateUserId", AccessorId); } }
+
+        /// <summary>The time zone the activity's times were set in (this machine's, as the data file keeps local times).</summary>
+        public TimeZoneInfo ActivityTimeZone { get { return TimeZoneInfo.Local; } }
         /// <summary>The name of the user the activity is scheduled for (its organizer).</summary>
         public string ScheduledFor { get { return AccessorName; } }
         /// <summary>The name of the user who scheduled the activity (CreatorID), else its organizer.</summary>

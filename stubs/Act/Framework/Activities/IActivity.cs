@@ -13,5 +13,8 @@ namespace Act.Framework.Activities
 
         /// <summary>The activity's type.</summary>
         ActivityType Type { get; }
+
+        /// <summary>How often the activity recurs (None: it does not).</summary>
+        ActivityRecurPeriod RecurPeriod { get; }
     }
 }

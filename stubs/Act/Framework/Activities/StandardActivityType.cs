@@ -2,5 +2,5 @@
 // database lists them (the sample data: Call, Meeting, To-do).
 namespace Act.Framework.Activities
 {
-    public enum StandardActivityType { Call, Meeting, ToDo }
+    public enum StandardActivityType { Call, Meeting, ToDo, Event }
 }

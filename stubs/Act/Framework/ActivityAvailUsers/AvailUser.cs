@@ -8,12 +8,13 @@ namespace Act.Framework.ActivityAvailUsers
     {
         internal AvailUser(Act.Framework.Users.User user)
         {
-            Key = user.ID;
+            Key = user.ContactID;
             ContactId = user.ContactID;
             Name = user.Name;
         }
 
-        /// <summary>The user's ID.</summary>
+        /// <summary>The user's key: the ID of the user's contact record, as callers compare it with their own record's
+        /// (Contacts.GetMyRecord.ID) and store it as a record's manager.</summary>
         public Guid Key { get; private set; }
 
         /// <summary>The ID of the user's contact record.</summary>

@@ -5,7 +5,7 @@ using System.Collections.Generic;
 
 namespace Act.Framework.ActivityResources
 {
-    public class ActivityResourceCollection : IEnumerable<ActivityResource>
+    public class ActivityResourceCollection : ActivityResourceList
     {
         private readonly List<ActivityResource> items = new List<ActivityResource>();
 
@@ -33,9 +33,7 @@ namespace Act.Framework.ActivityResources
 
         public void Clear() { items.Clear(); }
 
-        public IEnumerator<ActivityResource> GetEnumerator() { return items.GetEnumerator(); }
-
-        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return GetEnumerator(); }
+        public override IEnumerator<ActivityResource> GetEnumerator() { return items.GetEnumerator(); }
 
         internal string IdList()
         {

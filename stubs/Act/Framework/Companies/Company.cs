@@ -38,6 +38,22 @@ namespace Act.Framework.Companies
             return new Act.Framework.Contacts.ContactList(found);
         }
 
+        /// <summary>Links the contacts to the company by hand (adds them to its ContactIDs) and writes it.</summary>
+        public void AppendStaticContacts(Act.Framework.Contacts.ContactList contacts)
+        {
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> linked = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            foreach (Act.Framework.Contacts.Contact c in GetStaticContacts(null)) linked.Add(c);
+            if (contacts != null) foreach (Act.Framework.Contacts.Contact c in contacts) if (c != null && !Record.LinksTo("ContactIDs", c.ID)) linked.Add(c);
+            Record.SetLinks("ContactIDs", linked);
+            Update();
+        }
+
+        /// <summary>Links the company to the opportunities to add and unlinks it from those to remove (their CompanyIDs).</summary>
+        public void UpdateOpportunities(System.Guid[] opportunitiesToAdd, System.Guid[] opportunitiesToRemove)
+        {
+            Act.Framework.Opportunities.Opportunity.UpdateLinksOf(Record.Store, "CompanyIDs", ID, opportunitiesToAdd, opportunitiesToRemove);
+        }
+
         /// <summary>The opportunities of the contacts linked to the company by hand.</summary>
         public Act.Framework.Opportunities.OpportunityList GetStaticOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {

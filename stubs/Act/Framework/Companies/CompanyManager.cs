@@ -80,6 +80,9 @@ namespace Act.Framework.Companies
             return new CompanyList(found);
         }
 
+        /// <summary>Deletes the company's record from the database.</summary>
+        public void DeleteCompany(Company company) { DeleteMutableEntity(company); }
+
         public Company CreateCompany() { return new Company(new Record(framework.Store, "Company", null)); }
         public CompanyList GetCompanyAsCompanyList(Company company) { return new CompanyList(new[] { company }); }
     }

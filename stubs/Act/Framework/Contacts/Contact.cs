@@ -59,6 +59,17 @@ namespace Act.Framework.Contacts
 
         public override string ToString() { return FullName; }
 
+        /// <summary>The contact's e-mail address when it is a well-formed one, else "".</summary>
+        public string ValidEmailAddress
+        {
+            get
+            {
+                string email = Record.Get<string>("Email", "").Trim();
+                try { return email.Length > 0 && new System.Net.Mail.MailAddress(email).Address == email ? email : ""; }
+                catch (System.FormatException) { return ""; }
+            }
+        }
+
         /// <summary>The contact's name fields, set as a whole.</summary>
         public ContactFields ContactFields { get { return new ContactFields(Record); } }
 
@@ -77,6 +88,15 @@ namespace Act.Framework.Contacts
                 return System.Guid.Empty;
             }
         }
+
+        /// <summary>Links the contact to the opportunities to add and unlinks it from those to remove (their contacts).</summary>
+        public void UpdateOpportunities(System.Guid[] opportunitiesToAdd, System.Guid[] opportunitiesToRemove)
+        {
+            Act.Framework.Opportunities.Opportunity.UpdateLinksOf(Record.Store, "ContactIDs", ID, opportunitiesToAdd, opportunitiesToRemove);
+        }
+
+        /// <summary>The opportunities of this contact, as GetOpportunities(sortCriteria, filterCriteria) without either.</summary>
+        public Act.Framework.Opportunities.OpportunityList GetOpportunities() { return GetOpportunities(null, null); }
 
         /// <summary>The opportunities of this contact (those whose ContactID is the contact's); no sorting or filtering.</summary>
         public Act.Framework.Opportunities.OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.IFilterCriteria[] filterCriteria)

@@ -16,9 +16,6 @@ namespace Act.Framework.Contacts
 
         public int Count { get { return Items.Count; } }
 
-        /// <summary>The order the list's view shows its contacts in (none: as read).</summary>
-        public Act.Shared.Collections.SortCriteria[] SortCriteria { get; set; } = new Act.Shared.Collections.SortCriteria[0];
-
         /// <summary>The IDs of the contacts of the list that are tagged (selected) in its view.</summary>
         public Act.Shared.Collections.DataList<Act.Shared.Collections.IData>.TaggedObjectCollection<Act.Shared.Collections.IData> TaggedEntities { get; }
             = new Act.Shared.Collections.DataList<Act.Shared.Collections.IData>.TaggedObjectCollection<Act.Shared.Collections.IData>();

@@ -11,6 +11,10 @@ namespace Act.Framework.CustomEntities
         Group = 2,
         Company = 4,
         Opportunity = 8,
+        // Parents the callers also name (a history, a sub-opportunity, a ticket), as further flags.
+        History = 16,
+        SubOpportunity = 32,
+        Ticket = 64,
         // The plural names callers also use, for the same flags.
         Contacts = Contact,
         Groups = Group,

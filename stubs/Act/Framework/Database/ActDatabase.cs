@@ -6,7 +6,14 @@ namespace Act.Framework.Database
     {
         private readonly string name;
 
+        private readonly string path;
+
         internal ActDatabase(string name) { this.name = name; }
+
+        internal ActDatabase(string name, string path) { this.name = name; this.path = path; }
+
+        /// <summary>The full path of the database file that was opened.</summary>
+        public string DatabasePath { get { return path; } }
 
         /// <summary>The database's name (the data file's name).</summary>
         public string Name { get { return name; } }

@@ -1,7 +1,8 @@
 // Stands in for Act.Framework.Database.FieldDataType (outside code that can't be had): the kind of data a field holds. An enumeration, as the
 // callers use it (Select Case on a field's type, comparisons); its members are the names the project's
 // code uses; the first ones have the numbers the callers cast (CType(n, FieldDataType)): 0 yes/no, 1-6 and
-// 16-17 text, 7-9 numbers, 10-13 dates and times, 14 picture, 15 calculated.
+// 16-17 text, 7-9 numbers, 10-13 dates and times, 14 picture, 15 calculated. Text, PhoneNumber and EmailAddress
+// are the callers' other names of Character, Phone and Email (a field of one kind matches both).
 namespace Act.Framework.Database
 {
     public enum FieldDataType
@@ -25,8 +26,8 @@ namespace Act.Framework.Database
         Uppercase = 16,
         InitialCaps = 17,
         String,
-        Text,
-        Integer,
+        Text = Character,
+        Integer = 20,
         Boolean,
         Image,
         Numeric,
@@ -53,8 +54,8 @@ namespace Act.Framework.Database
         TimeInterval,
         Double2,
         Integer2,
-        EmailAddress,
-        Blob,
+        EmailAddress = Email,
+        Blob = 48,
         Link,
         Flag,
         LongText,
@@ -72,8 +73,8 @@ namespace Act.Framework.Database
         MultilineText,
         LongNumber,
         LongString,
-        PhoneNumber,
-        DecimalNumber,
+        PhoneNumber = Phone,
+        DecimalNumber = 67,
         Address,
         Month,
         RTF,

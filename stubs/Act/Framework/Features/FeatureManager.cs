@@ -8,6 +8,8 @@ namespace Act.Framework.Features
     {
         public const string Database_DefineFields = "Database_DefineFields";
         public const string DataExchange_ExportToExcel_ListViewsOnly = "DataExchange_ExportToExcel_ListViewsOnly";
+        public const string Opportunities_DeleteMyOpportunities = "Opportunities_DeleteMyOpportunities";
+        public const string Opportunities_DeleteOthersOpportunities = "Opportunities_DeleteOthersOpportunities";
 
         private readonly ActFramework framework;
 

@@ -77,6 +77,9 @@ namespace Act.Framework.Groups
             return new GroupList(found);
         }
 
+        /// <summary>Deletes the group's record from the database.</summary>
+        public void DeleteGroup(Group group) { DeleteMutableEntity(group); }
+
         public Group CreateGroup() { return new Group(new Record(framework.Store, "Group", null)); }
         public GroupList GetGroupAsGroupList(Group group) { return new GroupList(new[] { group }); }
     }

@@ -86,6 +86,15 @@ namespace Act.Framework.Histories
             return Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, attachment);
         }
 
+        /// <summary>A new history of the contact and the opportunity, without an attachment; its Update() writes it to the database.</summary>
+        public History CreateHistory(Act.Framework.Contacts.Contact contact, Act.Framework.Opportunities.Opportunity opportunity, Guid activityId,
+            HistoryType historyType, bool isPrivate, DateTime startTime, DateTime endTime, string regarding, string details)
+        {
+            History history = Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, null);
+            if (opportunity != null) history.OpportunityList = new Act.Framework.Opportunities.OpportunityList(new[] { opportunity });
+            return history;
+        }
+
         /// <summary>A new history of the contacts; its Update() writes it to the database.</summary>
         public History CreateHistory(Act.Framework.Contacts.ContactList contacts, Guid activityId, HistoryType historyType, bool isPrivate,
             DateTime startTime, DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment)
@@ -94,6 +103,13 @@ namespace Act.Framework.Histories
         }
 
         /// <summary>A new, empty history (now, no type, no records); the caller sets it and Update() writes it.</summary>
+        /// <summary>Deletes the history's record from the database.</summary>
+        public void DeleteHistory(History history)
+        {
+            if (history == null) throw new ArgumentNullException("history");
+            if (history.Record.Row != null) history.Record.Delete();
+        }
+
         public History CreateHistory()
         {
             Record r = new Record(framework.Store, Table, null);
@@ -156,6 +172,13 @@ namespace Act.Framework.Histories
             }
             found.Sort((x, y) => y.Record.Get("StartTime", DateTime.MinValue).CompareTo(x.Record.Get("StartTime", DateTime.MinValue)));
             return new HistoryList(found);
+        }
+
+        /// <summary>As above, those passing every filter, private ones included (as the two-argument overload).</summary>
+        public HistoryList GetHistories(Act.Shared.Collections.SortCriteria[] sortCriteria, Act.Framework.MutableEntities.MutableEntity entity,
+            IFilterCriteria[] filterCriteria)
+        {
+            return GetHistories(sortCriteria, entity, filterCriteria, true);
         }
 
         /// <summary>As the generic overload below, for a call that passes Nothing as the aggregation (AggregationType.None).</summary>

@@ -7,6 +7,11 @@ namespace Act.Framework.Lookups
         private readonly ActFramework framework;
         internal CompanyLookup(Criteria[] criteria, ActFramework framework) { this.criteria = criteria; this.framework = framework; }
 
+        // An appended lookup also holds the records of the earlier one; a narrowed one holds only records of it.
+        private readonly CompanyLookup earlier;
+        private readonly bool narrow;
+        internal CompanyLookup(Criteria[] criteria, ActFramework framework, CompanyLookup earlier, bool narrow) : this(criteria, framework) { this.earlier = earlier; this.narrow = narrow; }
+
         public Criteria[] GetLookupCriteria() { return criteria; }
 
         /// <summary>The company records that meet the criteria (joined by their logical operators).</summary>
@@ -14,8 +19,18 @@ namespace Act.Framework.Lookups
         {
             var found = new System.Collections.Generic.List<Act.Framework.Companies.Company>();
             foreach (Act.Framework.Companies.Company r in framework.Companies.GetAll())
-                if (Criteria.MatchesAll(criteria, r.Record)) found.Add(r);
-            return new Act.Framework.Companies.CompanyList(found);
+            {
+                bool meets = Criteria.MatchesAll(criteria, r.Record);
+                if (earlier != null)
+                {
+                    bool inEarlier = earlier.GetCompanies(null).IndexOf(r) >= 0;
+                    meets = narrow ? meets && inEarlier : meets || inEarlier;
+                }
+                if (meets) found.Add(r);
+            }
+            Act.Framework.Companies.CompanyList list = new Act.Framework.Companies.CompanyList(found);
+            if (sortCriteria != null && sortCriteria.Length > 0) list.Sort(sortCriteria);
+            return list;
         }
     }
 }

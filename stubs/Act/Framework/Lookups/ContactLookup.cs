@@ -21,7 +21,7 @@ namespace Act.Framework.Lookups
         public Act.Framework.Contacts.ContactList GetContacts() { return GetContacts(null); }
 
         /// <summary>The contacts that meet the criteria (joined by their logical operators), or those of the list it was made of.</summary>
-        public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
+        public Act.Framework.Contacts.ContactList GetContacts(params Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
             if (contacts != null) return new Act.Framework.Contacts.ContactList(contacts.Items);
             List<Act.Framework.Contacts.Contact> found = new List<Act.Framework.Contacts.Contact>();

@@ -7,6 +7,11 @@ namespace Act.Framework.Lookups
         private readonly ActFramework framework;
         internal GroupLookup(Criteria[] criteria, ActFramework framework) { this.criteria = criteria; this.framework = framework; }
 
+        // An appended lookup also holds the records of the earlier one; a narrowed one holds only records of it.
+        private readonly GroupLookup earlier;
+        private readonly bool narrow;
+        internal GroupLookup(Criteria[] criteria, ActFramework framework, GroupLookup earlier, bool narrow) : this(criteria, framework) { this.earlier = earlier; this.narrow = narrow; }
+
         public Criteria[] GetLookupCriteria() { return criteria; }
 
         /// <summary>The group records that meet the criteria (joined by their logical operators).</summary>
@@ -14,8 +19,18 @@ namespace Act.Framework.Lookups
         {
             var found = new System.Collections.Generic.List<Act.Framework.Groups.Group>();
             foreach (Act.Framework.Groups.Group r in framework.Groups.GetAll())
-                if (Criteria.MatchesAll(criteria, r.Record)) found.Add(r);
-            return new Act.Framework.Groups.GroupList(found);
+            {
+                bool meets = Criteria.MatchesAll(criteria, r.Record);
+                if (earlier != null)
+                {
+                    bool inEarlier = earlier.GetGroups(null).IndexOf(r) >= 0;
+                    meets = narrow ? meets && inEarlier : meets || inEarlier;
+                }
+                if (meets) found.Add(r);
+            }
+            Act.Framework.Groups.GroupList list = new Act.Framework.Groups.GroupList(found);
+            if (sortCriteria != null && sortCriteria.Length > 0) list.Sort(sortCriteria);
+            return list;
         }
     }
 }

@@ -12,7 +12,8 @@ namespace Act.Framework.Lookups
         {
             var field = fieldDescriptor as Act.Framework.ComponentModel.DBFieldDescriptor;
             if (field == null) throw new System.ArgumentException("Not a field descriptor", "fieldDescriptor");
-            return new CriteriaColumn(field.ColumnName);
+            if (field is Act.Framework.Contacts.ContactFieldDescriptor) return new ContactColumn(field.ColumnName, field.TableName ?? "Contact");
+            return new CriteriaColumn(field.ColumnName, field.TableName ?? "Contact");
         }
 
         /// <summary>The criteria column of a field given by its table (TBL_CONTACT or the table's name) and its column
@@ -23,7 +24,7 @@ namespace Act.Framework.Lookups
             if (table.StartsWith("TBL_", System.StringComparison.OrdinalIgnoreCase)) table = table.Substring(4);
             foreach (System.Data.DataTable t in framework.Store.Data.Tables)
                 if (string.Equals(t.TableName, table, System.StringComparison.OrdinalIgnoreCase)) table = t.TableName;
-            return new CriteriaColumn(FieldSchema.FindColumn(framework.Store, table, columnName) ?? columnName);
+            return new CriteriaColumn(FieldSchema.FindColumn(framework.Store, table, columnName) ?? columnName, table);
         }
 
         /// <summary>Reads the criteria of a saved query (.QRY, .CRY, .GRY, .ORY): an XML file whose elements carry
@@ -46,6 +47,27 @@ namespace Act.Framework.Lookups
                 list.Add(new Criteria(logical, left, right, new CriteriaColumn(e.GetAttribute("Column")), op, e.GetAttribute("Value")));
             }
             return list.ToArray();
+        }
+
+        /// <summary>Writes criteria to a saved query (.QRY) in the form LoadLookupCriteria reads; a criterion made of a
+        /// field and a text alone is written as Contains.</summary>
+        public void SaveLookupCriteria(Criteria[] criteria, System.IO.Stream stream)
+        {
+            System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
+            System.Xml.XmlElement root = doc.CreateElement("lookup");
+            doc.AppendChild(root);
+            foreach (Criteria k in criteria ?? new Criteria[0])
+            {
+                System.Xml.XmlElement e = doc.CreateElement("criteria");
+                e.SetAttribute("Column", k.FieldName ?? "");
+                e.SetAttribute("Operator", (k.Column != null ? k.Operator : OperatorEnum.Contains).ToString());
+                e.SetAttribute("Value", k.Value == null ? "" : k.Value.ToString());
+                e.SetAttribute("LogicalOperator", k.LogicalOperator.ToString());
+                e.SetAttribute("LeftParens", k.LeftParentheses.ToString());
+                e.SetAttribute("RightParens", k.RightParentheses.ToString());
+                root.AppendChild(e);
+            }
+            doc.Save(stream);
         }
 
         public ContactLookup LookupContactsReplace(Criteria[] criteria, bool includePrivate, bool includeUsers)
@@ -82,5 +104,13 @@ namespace Act.Framework.Lookups
         public GroupLookup LookupGroupsReplace(Criteria[] criteria) { return new GroupLookup(criteria, framework); }
 
         public OpportunityLookup LookupOpportunitiesReplace(Criteria[] criteria) { return new OpportunityLookup(criteria, framework); }
+
+        /// <summary>The records of the earlier lookup together with those that meet the criteria.</summary>
+        public CompanyLookup LookupCompaniesAppend(Criteria[] criteria, CompanyLookup lookup) { return new CompanyLookup(criteria, framework, lookup, false); }
+
+        public GroupLookup LookupGroupsAppend(Criteria[] criteria, GroupLookup lookup) { return new GroupLookup(criteria, framework, lookup, false); }
+
+        /// <summary>The records of the earlier lookup that also meet the criteria.</summary>
+        public OpportunityLookup LookupOpportunitiesNarrow(Criteria[] criteria, OpportunityLookup lookup) { return new OpportunityLookup(criteria, framework, lookup, true); }
     }
 }

@@ -76,6 +76,30 @@ namespace Act.Framework.MutableEntities
             return string.IsNullOrEmpty(display) ? u["Name"] as string ?? "" : display;
         }
 
+        /// <summary>A new record of the same table holding this one's field values (not its ID or dates), written.</summary>
+        internal Record CopyRecord()
+        {
+            Record copy = new Record(Record.Store, Record.Table, null);
+            if (Record.Row != null)
+                foreach (System.Data.DataColumn c in Record.Row.Table.Columns)
+                    if (c.ColumnName != "ID" && c.ColumnName != "Created" && c.ColumnName != "Edited" && Record.Row[c] != System.DBNull.Value)
+                        copy.Set(c.ColumnName, Record.Row[c]);
+            foreach (System.Collections.Generic.KeyValuePair<string, object> p in Record.Pending) copy.Set(p.Key, p.Value);
+            copy.Update();
+            return copy;
+        }
+
+        /// <summary>Whether the record is new (never written), deleted, changed but not written, or as written.</summary>
+        public EntityState State
+        {
+            get
+            {
+                if (Record.Row == null) return EntityState.New;
+                if (Record.Row.RowState == System.Data.DataRowState.Deleted || Record.Row.RowState == System.Data.DataRowState.Detached) return EntityState.Deleted;
+                return Record.Pending.Count > 0 ? EntityState.Modified : EntityState.Unchanged;
+            }
+        }
+
         /// <summary>Whether the record has changes not written yet (a new record counts as changed once a field is set).</summary>
         public bool HasChanges { get { return Record.Pending.Count > 0; } }
 
@@ -86,6 +110,12 @@ namespace Act.Framework.MutableEntities
             public class FieldSizeException : System.Exception
             {
                 public FieldSizeException(string message) : base(message) { }
+            }
+
+            /// <summary>A field that must hold a value was left empty.</summary>
+            public class EmptyValueFieldException : System.Exception
+            {
+                public EmptyValueFieldException(string message) : base(message) { }
             }
         }
 

@@ -10,6 +10,13 @@ namespace Act.Framework.MutableEntities
         /// <summary>The fields of the manager's table, as the manager's own GetFieldDescriptors.</summary>
         public DBFieldDescriptor[] GetFieldDescriptors() { return FieldDescriptors(); }
 
+        /// <summary>Deletes the record from the database (one never written has nothing to delete).</summary>
+        public void DeleteMutableEntity(MutableEntity entity)
+        {
+            if (entity == null) throw new System.ArgumentNullException("entity");
+            if (entity.Record.Row != null) entity.Record.Delete();
+        }
+
         /// <summary>The fields of the manager's table whose data type is one of the types.</summary>
         public DBFieldDescriptor[] GetFieldDescriptors(Act.Framework.Database.FieldDataType[] fieldTypes)
         {

@@ -53,5 +53,38 @@ namespace Act.Framework.Notes
             get { return new Act.Framework.Opportunities.OpportunityList(Record.LinkedRecords("OpportunityIDs", "Opportunity").ConvertAll(r => new Act.Framework.Opportunities.Opportunity(r))); }
             set { Record.SetLinks("OpportunityIDs", value); }
         }
+
+        private Act.Framework.SupplementalFiles.Attachment attachment;
+
+        /// <summary>The attached file; the row keeps its file name.</summary>
+        public Act.Framework.SupplementalFiles.Attachment Attachment
+        {
+            get
+            {
+                if (attachment == null && !string.IsNullOrEmpty(Record.Get<string>("Attachment", "")))
+                {
+                    attachment = new Act.Framework.SupplementalFiles.Attachment();
+                    attachment.FileName = Record.Get<string>("Attachment", "");
+                    attachment.DisplayName = System.IO.Path.GetFileName(attachment.FileName);
+                }
+                return attachment;
+            }
+            set { attachment = value; Record.Set("Attachment", value == null ? null : value.FileName); }
+        }
+
+        /// <summary>How many records of each kind the note is attached to, e.g. "1 contact(s), 1 group(s)".</summary>
+        public string AssociationSummary
+        {
+            get
+            {
+                System.Collections.Generic.List<string> parts = new System.Collections.Generic.List<string>();
+                int n;
+                if ((n = ContactList.Count) > 0) parts.Add(n + " contact(s)");
+                if ((n = CompanyList.Count) > 0) parts.Add(n + " company(ies)");
+                if ((n = GroupList.Count) > 0) parts.Add(n + " group(s)");
+                if ((n = OpportunityList.Count) > 0) parts.Add(n + " opportunity(ies)");
+                return string.Join(", ", parts.ToArray());
+            }
+        }
     }
 }

@@ -96,6 +96,13 @@ namespace Act.Framework.Notes
         }
 
         /// <summary>A new note (a plain note of now, made and managed by the user logged on); Update() writes it.</summary>
+        /// <summary>Deletes the note's record from the database.</summary>
+        public void DeleteNote(Note note)
+        {
+            if (note == null) throw new System.ArgumentNullException("note");
+            if (note.Record.Row != null) note.Record.Delete();
+        }
+
         public Note CreateNote()
         {
             Record r = new Record(framework.Store, Table, null);

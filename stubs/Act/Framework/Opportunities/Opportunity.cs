@@ -7,6 +7,12 @@ namespace Act.Framework.Opportunities
 
         public override string ToString() { return Record.Get<string>("Name", ""); }
 
+        /// <summary>Whether the user logged on manages the opportunity (its RecordManagerID).</summary>
+        public bool IsCallerRecordManager { get { return Record.Get("RecordManagerID", System.Guid.Empty) == Record.Store.CurrentUserID; } }
+
+        /// <summary>Drops the changes not written yet (a new opportunity is not written at all).</summary>
+        public void Cancel() { Record.Pending.Clear(); }
+
         /// <summary>The contact of the opportunity (its ContactID field); no sorting.</summary>
         public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {
@@ -76,6 +82,24 @@ namespace Act.Framework.Opportunities
 
         /// <summary>Links the groups to add and unlinks those to remove (its GroupIDs); Update() writes it.</summary>
         public void UpdateGroups(System.Guid[] groupsToAdd, System.Guid[] groupsToRemove) { UpdateLinks("GroupIDs", groupsToAdd, groupsToRemove); }
+
+        /// <summary>UpdateOpportunities of a contact, company or group (column ContactIDs, CompanyIDs or GroupIDs): the
+        /// opportunities of the IDs to add get the record among their links, those to remove lose it; each is written.</summary>
+        internal static void UpdateLinksOf(DataStore store, string column, System.Guid id, System.Guid[] toAdd, System.Guid[] toRemove)
+        {
+            if (store.Table("Opportunity") == null) return;
+            foreach (bool adding in new[] { true, false })
+                foreach (System.Guid g in (adding ? toAdd : toRemove) ?? new System.Guid[0])
+                {
+                    System.Data.DataRow row = store.Find("Opportunity", g);
+                    if (row == null) continue;
+                    Opportunity o = new Opportunity(new Record(store, "Opportunity", row));
+                    System.Guid[] one = { id };
+                    if (column == "ContactIDs") o.UpdateContacts(adding ? one : null, adding ? null : one);
+                    else o.UpdateLinks(column, adding ? one : null, adding ? null : one);
+                    o.Update();
+                }
+        }
 
         private void UpdateLinks(string column, System.Guid[] toAdd, System.Guid[] toRemove)
         {

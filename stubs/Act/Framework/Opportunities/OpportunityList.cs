@@ -15,6 +15,9 @@ namespace Act.Framework.Opportunities
 
         public int Count { get { return Items.Count; } }
 
+        /// <summary>The IDs of the records, in the list's order.</summary>
+        public System.Guid[] Keys { get { return Items.ConvertAll(x => x.ID).ToArray(); } }
+
         /// <summary>Whether the list holds the record (the same record: its ID).</summary>
         public bool Contains(Opportunity record) { return record != null && Items.Exists(x => x.ID == record.ID); }
 

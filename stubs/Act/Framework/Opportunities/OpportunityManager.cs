@@ -55,6 +55,18 @@ namespace Act.Framework.Opportunities
             return new OpportunityList(found);
         }
 
+        /// <summary>A new opportunity of that name, status, stage, estimated close date and privacy (not written yet).</summary>
+        public Opportunity CreateOpportunity(string name, OpportunityStatus status, Stage stage, System.DateTime estimatedCloseDate, bool isPrivate)
+        {
+            Opportunity o = CreateOpportunity();
+            o.Record.Set("Name", name);
+            o.Status = status;
+            if (stage != null) o.Record.Set("Stage", stage.Name);
+            o.EstimatedCloseDate = estimatedCloseDate;
+            o.IsPrivate = isPrivate;
+            return o;
+        }
+
         public Opportunity CreateOpportunity()
         {
             Record r = new Record(framework.Store, "Opportunity", null);
@@ -66,6 +78,18 @@ namespace Act.Framework.Opportunities
 
         /// <summary>A new opportunity, as CreateOpportunity.</summary>
         public Opportunity CreateEntity() { return CreateOpportunity(); }
+
+        /// <summary>The opportunities that pass every filter, in the order of the database.</summary>
+        public OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)
+        {
+            return new OpportunityList(GetAll().FindAll(o => FilterClause.PassesAll(filterCriteria, o.Record)));
+        }
+
+        /// <summary>The field of the user who manages an opportunity (its RecordManagerID).</summary>
+        public OpportunityFieldDescriptor GetUserFieldDescriptor() { return new OpportunityFieldDescriptor(framework.Store, "RecordManagerID"); }
+
+        /// <summary>The field of an opportunity's stage (its Stage).</summary>
+        public OpportunityFieldDescriptor GetStageFieldDescriptor(bool includeProcess) { return new OpportunityFieldDescriptor(framework.Store, "Stage"); }
 
         /// <summary>All opportunities, in the order of the database.</summary>
         public OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new OpportunityList(GetAll()); }

@@ -51,6 +51,15 @@ namespace Act.Framework.Opportunities
             return OpportunityProductManager.Select(r => r.LinksTo("OpportunityIDs", opportunityId), null);
         }
 
+        /// <summary>The fields of the products on opportunities (the OpportunityProduct table; none where there is no such table).</summary>
+        public ProductFieldDescriptor[] GetSuperProductFieldDescriptors()
+        {
+            List<ProductFieldDescriptor> all = new List<ProductFieldDescriptor>();
+            foreach (string c in FieldSchema.Columns(framework.Store, "OpportunityProduct"))
+                all.Add(new ProductFieldDescriptor(framework.Store, c));
+            return all.ToArray();
+        }
+
         /// <summary>The fields of the Product table (none where the database has no products table).</summary>
         public DBFieldDescriptor[] GetFieldDescriptors()
         {

@@ -9,6 +9,9 @@ namespace Act.Framework.Opportunities
         /// <summary>The stage's name (the Stage field of an opportunity).</summary>
         public string Name { get; private set; }
 
+        /// <summary>What the stage is (the stand-in's stages come from the opportunities' Stage field: its name).</summary>
+        public string Description { get { return Name ?? ""; } }
+
         /// <summary>The sales process of the stage (the stand-in's stages all belong to one, "Standard Sales Process").</summary>
         public Process Process { get { return new Process(Process.StandardName); } }
 

@@ -14,6 +14,10 @@ namespace Act.Framework.SupplementalFiles
         ContactHistory = History,
         Note,
         ActivityHistory,
-        File
+        File,
+        /// <summary>A file of the local file system (the same as File).</summary>
+        File_System_Local = File,
+        /// <summary>The record the attachment is written with (the history it goes with).</summary>
+        MateToEntity
     }
 }

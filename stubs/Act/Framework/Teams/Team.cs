@@ -13,6 +13,9 @@ namespace Act.Framework.Teams
 
         public string Name { get { return Record.Get<string>("Name", ""); } }
 
+        /// <summary>The team's description (its row's Description).</summary>
+        public string Description { get { return Record.Get<string>("Description", ""); } }
+
         /// <summary>The team's users (the UserIDs of its row that name a user).</summary>
         public Act.Framework.Users.User[] Roster
         {

@@ -8,6 +8,13 @@ namespace Act.Framework.Teams
 
         internal TeamManager(ActFramework framework) { this.framework = framework; }
 
+        /// <summary>The team with the ID (null where the database has none).</summary>
+        public Team GetTeam(System.Guid id)
+        {
+            foreach (Team t in Teams) if (t.ID == id) return t;
+            return null;
+        }
+
         public Team[] Teams
         {
             get

@@ -4,6 +4,8 @@ namespace Act.Framework.Users
     public enum Status
     {
         Active,
-        Inactive
+        Inactive,
+        /// <summary>The name other versions give Active.</summary>
+        Enabled = Active
     }
 }

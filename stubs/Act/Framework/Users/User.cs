@@ -3,7 +3,7 @@ using System;
 
 namespace Act.Framework.Users
 {
-    public class User
+    public class User : Act.Framework.IUser
     {
         internal readonly Record Record;
 
@@ -19,6 +19,16 @@ namespace Act.Framework.Users
         public Act.Framework.Roles.Role Role { get { return new Act.Framework.Roles.Role(Record.Get<string>("Role", "Standard")); } }
 
         internal Guid ContactID { get { return Record.Get<Guid>("ContactID", Guid.Empty); } }
+
+        /// <summary>The user's own contact record (its ContactID), Nothing where the user has none.</summary>
+        public Act.Framework.Contacts.Contact Contact
+        {
+            get
+            {
+                System.Data.DataRow row = ContactID == Guid.Empty ? null : Record.Store.Find("Contact", ContactID);
+                return row == null ? null : new Act.Framework.Contacts.Contact(new Record(Record.Store, "Contact", row));
+            }
+        }
 
         /// <summary>Whether the user may log on: Inactive where the user's Status column says so, else Active.</summary>
         public Status Status

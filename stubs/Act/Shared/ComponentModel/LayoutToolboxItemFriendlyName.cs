@@ -1,12 +1,13 @@
-// Stands in for Act.Shared.ComponentModel.LayoutToolboxItemFriendlyName (outside code that can't be had): the type that the project's declarations name.
+// Stands in for Act.Shared.ComponentModel.LayoutToolboxItemFriendlyNameAttribute (outside code that can't be had): the
+// attribute the project's components carry, as <LayoutToolboxItemFriendlyName()> or in full.
 namespace Act.Shared.ComponentModel
 {
-    public class LayoutToolboxItemFriendlyName : System.Attribute
+    public class LayoutToolboxItemFriendlyNameAttribute : System.Attribute
     {
-        public LayoutToolboxItemFriendlyName() { }
+        public LayoutToolboxItemFriendlyNameAttribute() { }
 
         /// <summary>The name the layout designer's toolbox shows for the component.</summary>
-        public LayoutToolboxItemFriendlyName(string friendlyName) { FriendlyName = friendlyName; }
+        public LayoutToolboxItemFriendlyNameAttribute(string friendlyName) { FriendlyName = friendlyName; }
 
         public string FriendlyName { get; }
     }

@@ -37,6 +37,9 @@ namespace Act.UI.Contacts
             Enable();
         }
 
+        /// <summary>The dialog over all the database's contacts, none ticked.</summary>
+        public ContactPickerDialog(ActApplication app) : this(app, app.ActFramework.Contacts.GetContacts(null), null) { }
+
         /// <summary>Whether OK needs at least one contact ticked.</summary>
         public bool SelectedContactRequired
         {

@@ -5,6 +5,8 @@ namespace Act.UI.Database
     public enum DefineFieldsDialogMode
     {
         Custom,
-        Edit
+        Edit,
+        /// <summary>The fields of the record type listed, to look at or add to.</summary>
+        View
     }
 }

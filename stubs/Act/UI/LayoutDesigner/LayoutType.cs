@@ -12,6 +12,8 @@ namespace Act.UI.LayoutDesigner
         BuiltIn,
         /// <summary>The current detail view's layout file (.lay); read here as the contact layout.</summary>
         Lay,
+        /// <summary>The layout of the current record form; read here as the contact layout.</summary>
+        Form,
         // The detail views' names for the same layouts.
         ContactDetailView = ContactLayout,
         CompanyDetailView = CompanyLayout,

@@ -7,9 +7,15 @@ namespace DevExpress.XtraCharts.Wizard
 
         public ChartWizard(ChartControl chart) { this.chart = chart; }
 
+        /// <summary>The size of the wizard's window.</summary>
+        public System.Drawing.Size Size { get; set; } = new System.Drawing.Size(360, 260);
+
+        /// <summary>Where the splitter between the tasks and the chart lies, in percent of the width (the stand-in shows one list).</summary>
+        public double SplitterPositionPercentage { get; set; }
+
         public System.Windows.Forms.DialogResult ShowDialog()
         {
-            using (var form = new System.Windows.Forms.Form { Text = "Chart Wizard", StartPosition = System.Windows.Forms.FormStartPosition.CenterParent, Size = new System.Drawing.Size(360, 260) })
+            using (var form = new System.Windows.Forms.Form { Text = "Chart Wizard", StartPosition = System.Windows.Forms.FormStartPosition.CenterParent, Size = Size })
             {
                 var list = new System.Windows.Forms.ListBox { Dock = System.Windows.Forms.DockStyle.Fill };
                 foreach (Series s in chart.Series) list.Items.Add(s.Name + " (" + s.View + ")");

@@ -6,6 +6,7 @@ namespace DevExpress.XtraEditors.Controls
         Default,
         NoBorder,
         Simple,
-        Office2003
+        Office2003,
+        HotFlat
     }
 }

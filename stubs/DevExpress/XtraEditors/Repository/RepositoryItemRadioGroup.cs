@@ -16,6 +16,11 @@ namespace DevExpress.XtraEditors.Repository
 
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
 
+        private readonly DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel = new DevExpress.LookAndFeel.UserLookAndFeel();
+
+        /// <summary>The paint style (skin) of the group, as set.</summary>
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get { return lookAndFeel; } }
+
         public void BeginInit() { }
 
         public void EndInit() { }

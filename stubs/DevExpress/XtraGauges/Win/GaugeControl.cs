@@ -6,6 +6,10 @@ namespace DevExpress.XtraGauges.Win
         /// <summary>The gauges the control shows.</summary>
         public DevExpress.XtraGauges.Base.GaugeCollection Gauges { get; } = new DevExpress.XtraGauges.Base.GaugeCollection();
 
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
+
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+
         /// <summary>Saves the gauges (name, bounds, and each scale's range and value) as XML.</summary>
         public void SaveLayoutToXml(string fileName)
         {
@@ -26,7 +30,13 @@ namespace DevExpress.XtraGauges.Win
         /// <summary>Reads back what SaveLayoutToXml wrote, into the gauges and scales of the same names.</summary>
         public void RestoreLayoutFromXml(string fileName)
         {
-            var root = System.Xml.Linq.XDocument.Load(fileName).Root;
+            using (var stream = System.IO.File.OpenRead(fileName)) RestoreLayoutFromStream(stream);
+        }
+
+        /// <summary>As RestoreLayoutFromXml, from a stream.</summary>
+        public void RestoreLayoutFromStream(System.IO.Stream stream)
+        {
+            var root = System.Xml.Linq.XDocument.Load(stream).Root;
             foreach (DevExpress.XtraGauges.Base.IGauge g in Gauges)
             {
                 var circular = g as DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge;

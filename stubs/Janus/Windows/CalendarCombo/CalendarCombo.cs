@@ -45,5 +45,8 @@ namespace Janus.Windows.CalendarCombo
 
         /// <summary>The look of the control; kept as set.</summary>
         public VisualStyle VisualStyle { get; set; }
+
+        /// <summary>The border style (kept; the date picker draws its own border).</summary>
+        public new BorderStyle BorderStyle { get; set; }
     }
 }

@@ -22,6 +22,13 @@ namespace Janus.Windows.Common
 
         public System.Drawing.Font FooterFont { get; set; }
 
+        /// <summary>Whether tips show at all.</summary>
+        public bool Enabled { get; set; } = true;
+
+        /// <summary>The font of a tip's header and the colour of its text.</summary>
+        public System.Drawing.Font HeaderFont { get; set; }
+        public System.Drawing.Color ForeColor { get; set; } = System.Drawing.SystemColors.InfoText;
+
         public OfficeColorScheme OfficeColorScheme { get; set; }
 
         /// <summary>The tip's back colour when OfficeColorScheme is Custom.</summary>
@@ -46,7 +53,7 @@ namespace Janus.Windows.Common
         public void Show(SuperTipSettings settings, System.Drawing.Point location, int duration)
         {
             Hide();
-            if (settings == null) return;
+            if (settings == null || !Enabled) return;
             var text = string.Join(System.Environment.NewLine + System.Environment.NewLine,
                 System.Linq.Enumerable.Where(new[] { settings.HeaderText, settings.Text, settings.FooterText },
                     t => !string.IsNullOrEmpty(t)));
@@ -68,6 +75,7 @@ namespace Janus.Windows.Common
                 Padding = new System.Windows.Forms.Padding(4)
             };
             if (Font != null) label.Font = Font;
+            label.ForeColor = ForeColor;
             form.Controls.Add(label);
             shown = form;
             form.Show();

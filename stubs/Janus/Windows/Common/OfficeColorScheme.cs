@@ -6,6 +6,7 @@ namespace Janus.Windows.Common
         Blue,
         Silver,
         Black,
-        Custom
+        Custom,
+        Gray
     }
 }

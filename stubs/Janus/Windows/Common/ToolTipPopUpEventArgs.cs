@@ -3,5 +3,7 @@ namespace Janus.Windows.Common
 {
     public class ToolTipPopUpEventArgs : System.EventArgs
     {
+        /// <summary>Set by a handler to keep the tip from showing.</summary>
+        public bool Cancel { get; set; }
     }
 }

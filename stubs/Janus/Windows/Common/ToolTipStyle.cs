@@ -6,6 +6,7 @@ namespace Janus.Windows.Common
         Standard,
         Balloon,
         Office2003,
-        NotificationWithSubtitle
+        NotificationWithSubtitle,
+        JanusStandaloneSuperTip
     }
 }

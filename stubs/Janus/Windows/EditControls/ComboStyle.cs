@@ -6,6 +6,8 @@ namespace Janus.Windows.EditControls
         Combo,
         DropDownList,
         /// <summary>A drop-down list whose text can be typed in.</summary>
-        DropDown
+        DropDown,
+        /// <summary>A list whose text is only picked, never typed (as DropDownList).</summary>
+        ReadOnlyList
     }
 }

@@ -6,6 +6,7 @@ namespace Janus.Windows.EditControls
         Empty,
         Top,
         Center,
-        Bottom
+        Bottom,
+        Near
     }
 }

@@ -2,5 +2,5 @@
 // text is aligned.
 namespace Janus.Windows.EditControls
 {
-    public enum TextAlignment { Near, Center, Far, Empty }
+    public enum TextAlignment { Near, Center, Far, Empty, Default }
 }

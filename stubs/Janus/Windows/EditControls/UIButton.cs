@@ -14,6 +14,7 @@ namespace Janus.Windows.EditControls
 
         /// <summary>Where the text sits up and down the button, as set.</summary>
         public TextAlignment TextVerticalAlignment { get; set; }
+        public TextAlignment TextHorizontalAlignment { get; set; }
 
         /// <summary>The size the button's image is drawn at, as set.</summary>
         public System.Drawing.Size ImageSize { get; set; }
@@ -21,6 +22,8 @@ namespace Janus.Windows.EditControls
 
         /// <summary>The base colour of the Custom Office scheme.</summary>
         public System.Drawing.Color OfficeCustomColor { get; set; }
+        public Janus.Windows.UI.Office2007ColorScheme Office2007ColorScheme { get; set; }
+        public System.Drawing.Color Office2007CustomColor { get; set; }
 
         public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
     }

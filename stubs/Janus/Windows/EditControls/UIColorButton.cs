@@ -12,6 +12,15 @@ namespace Janus.Windows.EditControls
         [System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)]
         public UIColorPicker ColorPicker { get { return colorPicker; } }
 
+        /// <summary>The Office colour scheme of the button and its picker (kept).</summary>
+        public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
+
+        /// <summary>The base colour of the Custom scheme (kept).</summary>
+        public System.Drawing.Color OfficeCustomColor { get; set; }
+
+
+        /// <summary>Whether the button shows the chosen colour's name, kept as set.</summary>
+        public bool UseColorName { get; set; }
 
         /// <summary>The colour chosen; setting it tells SelectedColorChanged.</summary>
         public System.Drawing.Color SelectedColor

@@ -11,7 +11,25 @@ namespace Janus.Windows.EditControls
             if (MoreColorsButtonClick != null) MoreColorsButtonClick(this, e);
         }
 
-        public System.Drawing.Color SelectedColor { get; set; }
+        private System.Drawing.Color selectedColor;
+
+        /// <summary>The colour chosen; a change raises SelectedColorChanged.</summary>
+        public System.Drawing.Color SelectedColor
+        {
+            get { return selectedColor; }
+            set
+            {
+                if (selectedColor == value) return;
+                selectedColor = value;
+                if (SelectedColorChanged != null) SelectedColorChanged(this, System.EventArgs.Empty);
+            }
+        }
+
+        public event System.EventHandler SelectedColorChanged;
+
+        /// <summary>The colours the picker offers, and in how many columns.</summary>
+        public System.Collections.Generic.List<UIColorEntry> ColorEntries { get; } = new System.Collections.Generic.List<UIColorEntry>();
+        public int Columns { get; set; } = 8;
 
         /// <summary>Raised when the user picks the automatic colour.</summary>
         public event System.EventHandler AutomaticButtonClick;

@@ -1,14 +1,8 @@
 // Stands in for Janus.Windows.EditControls.UIComboBox (outside code that can't be had): the type that the project's declarations name.
 namespace Janus.Windows.EditControls
 {
-    public class UIComboBox : System.Windows.Forms.ComboBox
+    public class UIComboBox : UIComboBase
     {
-        /// <summary>Combo lets the text be typed; DropDownList only picks from the list.</summary>
-        public ComboStyle ComboStyle
-        {
-            get { return DropDownStyle == System.Windows.Forms.ComboBoxStyle.DropDownList ? ComboStyle.DropDownList : ComboStyle.Combo; }
-            set { DropDownStyle = value == ComboStyle.DropDownList ? System.Windows.Forms.ComboBoxStyle.DropDownList : System.Windows.Forms.ComboBoxStyle.DropDown; }
-        }
 
         /// <summary>Raised when another item is selected.</summary>
         public event System.EventHandler SelectedItemChanged;

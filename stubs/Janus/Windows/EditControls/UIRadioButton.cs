@@ -3,5 +3,7 @@ namespace Janus.Windows.EditControls
 {
     public class UIRadioButton : System.Windows.Forms.RadioButton
     {
+        /// <summary>The vertical alignment of the text, kept as set.</summary>
+        public TextAlignment TextVerticalAlignment { get; set; }
     }
 }

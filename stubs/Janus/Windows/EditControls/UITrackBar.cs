@@ -8,5 +8,8 @@ namespace Janus.Windows.EditControls
         {
             SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, true);
         }
+
+        /// <summary>The colour of the slider (kept; the WinForms track bar draws its own).</summary>
+        public System.Drawing.Color ThumbColor { get; set; }
     }
 }

@@ -29,6 +29,12 @@ namespace Janus.Windows.GridEX
             }
         }
 
+        /// <summary>A style from its number, as designers write it (CType(1, BorderStyle)): 0 None, 1 Flat, 2 Sunken.</summary>
+        public static explicit operator BorderStyle(int value)
+        {
+            return new BorderStyle(value);
+        }
+
         public override string ToString()
         {
             return value == 0 ? "None" : value == 1 ? "Flat" : "Sunken";

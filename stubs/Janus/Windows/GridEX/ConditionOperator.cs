@@ -25,6 +25,11 @@ namespace Janus.Windows.GridEX
         NotIn,
         Like,
         NotLike,
-        IsNotNull
+        IsNotNull,
+        /// <summary>No comparison chosen (a filter-row cell whose column offers none).</summary>
+        None,
+        /// <summary>The names other versions give GreaterThan and LessThan.</summary>
+        Greater = GreaterThan,
+        Less = LessThan
     }
 }

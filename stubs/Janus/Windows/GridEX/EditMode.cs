@@ -4,6 +4,9 @@ namespace Janus.Windows.GridEX
     public enum EditMode
     {
         NotEditing,
-        Editing
+        Editing,
+        /// <summary>A cell is open for editing (Editing, as the views' callers name it).</summary>
+        EditOn = Editing,
+        InProgress = Editing
     }
 }

@@ -10,6 +10,7 @@ namespace Janus.Windows.GridEX
         CalendarCombo,
         MultiColumnDropDownList,
         CheckBox,
-        Default
+        Default,
+        Slider
     }
 }

@@ -5,6 +5,8 @@ namespace Janus.Windows.GridEX
     {
         None,
         Automatic,
-        Manual
+        Manual,
+        /// <summary>The filter row shows (as the views' callers name it).</summary>
+        On
     }
 }

@@ -4,6 +4,7 @@ namespace Janus.Windows.GridEX
     public enum FormatMode
     {
         UseStringFormat,
-        UseIFormattable
+        UseIFormattable,
+        UseIfAttached
     }
 }

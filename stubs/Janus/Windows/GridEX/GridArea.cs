@@ -23,6 +23,9 @@ namespace Janus.Windows.GridEX
         Records,
         TableHeader,
         TotalRow,
-        NonClientArea
+        NonClientArea,
+        TotalColumn,
+        /// <summary>A record's cells.</summary>
+        Record
     }
 }

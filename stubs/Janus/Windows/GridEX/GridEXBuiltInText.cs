@@ -26,6 +26,7 @@ namespace Janus.Windows.GridEX
         FilterRowStringConditionStartsWithText,
         FilterRowHelpText,
         InEditModeHint,
-        FilterRowValueSelectorEmptyText
+        FilterRowValueSelectorEmptyText,
+        FilterRowInputPrompt
     }
 }

@@ -14,6 +14,11 @@ namespace Janus.Windows.GridEX
 
         public GridEXColumn(string key, ColumnType columnType) : this(key) { ColumnType = columnType; }
 
+        public GridEXColumn(string key, ColumnType columnType, EditType editType) : this(key, columnType) { EditType = editType; }
+
+        /// <summary>Whether the user may select the column's cells.</summary>
+        public bool Selectable { get; set; } = true;
+
         /// <summary>The image of the grid's ImageList the column shows (-1: none).</summary>
         public int ImageIndex { get; set; } = -1;
 
@@ -69,6 +74,10 @@ namespace Janus.Windows.GridEX
 
         public ColumnType ColumnType { get; set; } = ColumnType.Text;
         public FilterEditType FilterEditType { get; set; }
+
+        /// <summary>How the column's filter-row cell compares (None: no comparison chosen) and the comparison it starts with.</summary>
+        public ConditionOperator FilterRowComparison { get; set; } = ConditionOperator.None;
+        public FilterConditionOperator DefaultFilterRowComparison { get; set; } = FilterConditionOperator.Equal;
 
         /// <summary>The .NET format string of the cells.</summary>
         public string FormatString { get; set; } = "";

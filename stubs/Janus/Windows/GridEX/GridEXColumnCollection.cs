@@ -23,6 +23,9 @@ namespace Janus.Windows.GridEX
             set { base[index] = value; }
         }
 
+        /// <summary>Whether a column has that key.</summary>
+        public bool Contains(string key) { return this[key] != null; }
+
         /// <summary>The column with that key, or null.</summary>
         public GridEXColumn this[string key]
         {
@@ -34,6 +37,18 @@ namespace Janus.Windows.GridEX
         {
             GridEXColumn column = this[key];
             return column != null && Remove(column);
+        }
+
+        // Adding, inserting and removing keep each column's Index its place in the collection.
+        public new void Add(GridEXColumn column) { base.Add(column); Renumber(); }
+        public new void Insert(int index, GridEXColumn column) { base.Insert(index, column); Renumber(); }
+        public new bool Remove(GridEXColumn column) { bool done = base.Remove(column); Renumber(); return done; }
+        public new void RemoveAt(int index) { base.RemoveAt(index); Renumber(); }
+
+        private void Renumber()
+        {
+            for (int i = 0; i < Count; i++)
+                base[i].Index = i;
         }
     }
 }

@@ -4,6 +4,16 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXGroup
     {
+        public GridEXGroup() { }
+
+        /// <summary>A group by the column (ascending).</summary>
+        public GridEXGroup(GridEXColumn column)
+        {
+            Column = column;
+            Table = column.Table;
+            SortOrder = SortOrder.Ascending;
+        }
+
         public GridEXTable Table { get; set; }
 
         public GridEXColumn Column { get; set; }

@@ -5,5 +5,12 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXGroupCollection : List<GridEXGroup>
     {
+        /// <summary>Groups the table's rows by the column (ascending) as the innermost group.</summary>
+        public GridEXGroup Add(GridEXColumn column)
+        {
+            GridEXGroup group = new GridEXGroup { Column = column, Table = column.Table, SortOrder = SortOrder.Ascending };
+            Add(group);
+            return group;
+        }
     }
 }

@@ -4,6 +4,14 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXGroupHeaderTotal
     {
+        public GridEXGroupHeaderTotal() { }
+
+        /// <summary>A total of a column by an aggregate function, shown under that column.</summary>
+        public GridEXGroupHeaderTotal(GridEXColumn column, AggregateFunction aggregateFunction) { Column = column; ColumnAlign = column; AggregateFunction = aggregateFunction; }
+
+        public GridEXColumn Column { get; set; }
+        public AggregateFunction AggregateFunction { get; set; }
+
         public GridEXTable Table { get; set; }
 
         public string Key { get; set; }

@@ -89,6 +89,9 @@ namespace Janus.Windows.GridEX
         // Group rows (the stand-in shows records only, so a record row has none of these).
         public int Children { get { return 0; } }
         public bool Expanded { get; set; }
+
+        /// <summary>Whether the grid shows the row (its grid row, where it has one, is visible).</summary>
+        public bool IsVisible { get { return Grid == null || RowIndex < 0 || RowIndex >= Grid.Rows.Count || Grid.Rows[RowIndex].Visible; } }
         public string GroupCaption { get; set; }
         public object GroupValue { get; set; }
         public GridEXRow[] GetChildRows() { return new GridEXRow[0]; }

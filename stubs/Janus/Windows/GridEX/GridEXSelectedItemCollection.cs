@@ -15,8 +15,8 @@ namespace Janus.Windows.GridEX
             this.grid = grid;
             foreach (System.Windows.Forms.DataGridViewRow row in grid.SelectedRows)
                 items.Insert(0, new GridEXSelectedItem(grid.RowOf(row)));
-            if (items.Count == 0 && grid.CurrentRow != null)
-                items.Add(new GridEXSelectedItem(grid.RowOf(grid.CurrentRow)));
+            if (items.Count == 0 && ((System.Windows.Forms.DataGridView)grid).CurrentRow != null)
+                items.Add(new GridEXSelectedItem(grid.RowOf(((System.Windows.Forms.DataGridView)grid).CurrentRow)));
         }
 
         public int Count

@@ -16,6 +16,12 @@ namespace Janus.Windows.GridEX
             return sortKey;
         }
 
+        /// <summary>Adds an ascending key on a column of the table.</summary>
+        public GridEXSortKey Add(GridEXColumn column)
+        {
+            return Add(column, SortOrder.Ascending);
+        }
+
         /// <summary>Adds a key on the table's column of that key.</summary>
         public GridEXSortKey Add(string columnKey, SortOrder sortOrder)
         {

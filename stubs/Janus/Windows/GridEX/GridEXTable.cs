@@ -203,9 +203,9 @@ namespace Janus.Windows.GridEX
         /// <summary>The text lines of the column headers.</summary>
         public int HeaderLines { get; set; } = 1;
 
-        private readonly List<GridEXGroupHeaderTotal> groupHeaderTotals = new List<GridEXGroupHeaderTotal>();
+        private readonly GridEXGroupHeaderTotalCollection groupHeaderTotals = new GridEXGroupHeaderTotalCollection();
 
         /// <summary>The totals shown in the group headers of the table.</summary>
-        public List<GridEXGroupHeaderTotal> GroupHeaderTotals { get { return groupHeaderTotals; } }
+        public GridEXGroupHeaderTotalCollection GroupHeaderTotals { get { return groupHeaderTotals; } }
     }
 }

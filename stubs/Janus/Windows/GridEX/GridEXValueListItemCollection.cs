@@ -4,8 +4,11 @@ using System.Collections.Generic;
 
 namespace Janus.Windows.GridEX
 {
-    public class GridEXValueListItemCollection : List<GridEXValueListItem>
+    public class GridEXValueListItemCollection : List<GridEXValueListItem>, Janus.Data.IJanusValueItemCollection
     {
+        /// <summary>Adds an item of that value and display text.</summary>
+        public void Add(object value, string text) { Add(new GridEXValueListItem(value, text)); }
+
         /// <summary>Orders the items by their display text.</summary>
         public new void Sort()
         {

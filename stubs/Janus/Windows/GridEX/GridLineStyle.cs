@@ -5,6 +5,8 @@ namespace Janus.Windows.GridEX
     {
         Solid,
         Dotted,
-        Dots
+        Dots,
+        /// <summary>Lines in a light colour.</summary>
+        Light
     }
 }

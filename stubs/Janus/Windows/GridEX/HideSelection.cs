@@ -14,6 +14,8 @@ namespace Janus.Windows.GridEX
         /// <summary>The selection is hidden while the grid has no focus.</summary>
         WithoutFocus,
         /// <summary>The selection is hidden while the grid has no focus.</summary>
-        HideUnfocused
+        HideUnfocused,
+        /// <summary>As the grid's designer sets it (kept; the stand-in draws the selection as always).</summary>
+        WithoutInactiveGroup
     }
 }

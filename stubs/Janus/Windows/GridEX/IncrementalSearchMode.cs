@@ -19,6 +19,12 @@ namespace Janus.Windows.GridEX
         /// <summary>Searches all the columns.</summary>
         All,
         /// <summary>The first row whose text starts with what was typed, or else the nearest.</summary>
-        StartsWithBestFit
+        StartsWithBestFit,
+        /// <summary>The first row with a word that starts with what was typed.</summary>
+        StartsWithPartialWord,
+        /// <summary>The first row whose current column's text starts with what was typed.</summary>
+        StartsWithCurrentColumn,
+        /// <summary>The name other versions give All.</summary>
+        AllColumns = All
     }
 }

@@ -34,6 +34,16 @@ namespace Janus.Windows.Ribbon
 
         public string ImageKey { get; set; }
 
+        public int LargeImageIndex { get; set; } = -1;
+
+        public string LargeImageKey { get; set; }
+
+        /// <summary>The key that picks the command from the keyboard.</summary>
+        public string KeyTip { get; set; }
+
+        private readonly Janus.Windows.Common.SuperTipSettings superTipSettings = new Janus.Windows.Common.SuperTipSettings();
+        public Janus.Windows.Common.SuperTipSettings SuperTipSettings { get { return superTipSettings; } }
+
         public System.Drawing.Image Image { get; set; }
 
         public bool Enabled { get; set; } = true;

@@ -7,6 +7,7 @@ namespace Janus.Windows.Schedule
         AllowAddNew,
         ClickOnDate,
         Double,
-        ShowEditControl
+        ShowEditControl,
+        MarqueeSelection
     }
 }

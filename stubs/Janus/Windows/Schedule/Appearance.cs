@@ -4,6 +4,7 @@ namespace Janus.Windows.Schedule
     public enum Appearance
     {
         Flat,
-        Office2003
+        Office2003,
+        Default
     }
 }

@@ -14,5 +14,8 @@ namespace Janus.Windows.Schedule
         public string PropertyChanged { get; set; }
 
         public bool Cancel { get; set; }
+
+        /// <summary>The value the changed property is about to take.</summary>
+        public object ProposedValue { get; set; }
     }
 }

@@ -6,6 +6,8 @@ namespace Janus.Windows.Schedule
         None,
         Flat,
         Alternated,
-        TwelveHour
+        TwelveHour,
+        Analog,
+        Clock
     }
 }

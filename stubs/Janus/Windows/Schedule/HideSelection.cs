@@ -7,6 +7,7 @@ namespace Janus.Windows.Schedule
         HideOutOfFocus,
         HideUnfocusedSelection,
         InactiveControl,
-        NoGroupAppointments
+        NoGroupAppointments,
+        EmptyAreas
     }
 }

@@ -3,6 +3,8 @@ namespace Janus.Windows.Schedule
 {
     public enum HitTest
     {
-        BeyondDaysOnView
+        BeyondDaysOnView,
+        Appointment,
+        Days
     }
 }

@@ -14,6 +14,17 @@ namespace Janus.Windows.Schedule
         Minutes10,
         Minutes15,
         Minutes20,
-        Minutes30
+        Minutes30,
+        Minute5 = FiveMinutes,
+        Minute10 = TenMinutes,
+        Minute15 = FifteenMinutes,
+        Minute20 = TwentyMinutes,
+        Minute30 = ThirtyMinutes,
+        Minute60 = SixtyMinutes,
+        quarterHour = FifteenMinutes,
+        halfHour = ThirtyMinutes,
+        oneHour = SixtyMinutes,
+        threeHours = 100,
+        days = 101
     }
 }

@@ -4,6 +4,7 @@ namespace Janus.Windows.Schedule
     public enum LayoutPages
     {
         OnePage,
-        TwoPages
+        TwoPages,
+        Flow
     }
 }

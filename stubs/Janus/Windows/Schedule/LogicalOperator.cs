@@ -5,6 +5,8 @@ namespace Janus.Windows.Schedule
     {
         And,
         AndOp,
-        Or
+        Or,
+        StartGroup,
+        EndGroup
     }
 }

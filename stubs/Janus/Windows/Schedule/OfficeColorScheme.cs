@@ -3,6 +3,5 @@ namespace Janus.Windows.Schedule
 {
     public enum OfficeColorScheme
     {
-        Custom
-    }
+        Custom, OfficeCustom }
 }

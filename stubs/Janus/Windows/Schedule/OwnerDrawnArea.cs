@@ -30,6 +30,8 @@ namespace Janus.Windows.Schedule
         HScrollBar = 2097152,
         VScrollBar = 4194304,
         Bottom = 8388608,
-        All = 16777215
+        All = 16777215,
+        /// <summary>The appointments (the name other versions give ScheduleAppointment).</summary>
+        Items = ScheduleAppointment
     }
 }

@@ -58,12 +58,14 @@ namespace Janus.Windows.Schedule
                     case ScheduleView.Month:
                         first = new System.DateTime(first.Year, first.Month, 1);
                         first = first.AddDays(-(int)first.DayOfWeek);
-                        count = 42;
+                        count = monthWeeks * 7;
                         break;
                 }
                 dates.Clear();
                 for (int i = 0; i < count; i++)
                     dates.Add(first.AddDays(i));
+                if (DatesChanged != null) DatesChanged(this, System.EventArgs.Empty);
+                Invalidate();
             }
         }
 
@@ -84,6 +86,36 @@ namespace Janus.Windows.Schedule
         public ScheduleAppointmentCollection Appointments
         {
             get { return appointments; }
+        }
+
+        /// <summary>Writes the appointments (key, text, description, start, end, all-day) to the stream as XML.</summary>
+        public void SaveAppointments(System.IO.Stream stream)
+        {
+            System.Xml.Linq.XElement root = new System.Xml.Linq.XElement("Appointments");
+            foreach (ScheduleAppointment a in appointments)
+                root.Add(new System.Xml.Linq.XElement("Appointment",
+                    new System.Xml.Linq.XAttribute("Key", a.Key ?? ""),
+                    new System.Xml.Linq.XAttribute("Text", a.Text ?? ""),
+                    new System.Xml.Linq.XAttribute("Description", a.Description ?? ""),
+                    new System.Xml.Linq.XAttribute("StartTime", a.StartTime),
+                    new System.Xml.Linq.XAttribute("EndTime", a.EndTime),
+                    new System.Xml.Linq.XAttribute("AllDayEvent", a.AllDayEvent)));
+            root.Save(stream);
+        }
+
+        /// <summary>Adds the appointments that SaveAppointments wrote to the stream.</summary>
+        public void LoadAppointments(System.IO.Stream stream)
+        {
+            foreach (System.Xml.Linq.XElement e in System.Xml.Linq.XElement.Load(stream).Elements("Appointment"))
+                appointments.Add(new ScheduleAppointment
+                {
+                    Key = (string)e.Attribute("Key"),
+                    Text = (string)e.Attribute("Text"),
+                    Description = (string)e.Attribute("Description"),
+                    StartTime = (System.DateTime)e.Attribute("StartTime"),
+                    EndTime = (System.DateTime)e.Attribute("EndTime"),
+                    AllDayEvent = (bool)e.Attribute("AllDayEvent")
+                });
         }
 
         private readonly ScheduleAppointmentCollection selectedAppointments = new ScheduleAppointmentCollection();
@@ -136,6 +168,12 @@ namespace Janus.Windows.Schedule
         public ScheduleFormatStyle AllDayAreaBackgroundStyle { get; } = new ScheduleFormatStyle();
 
         private readonly ScheduleAppointmentOwnerCollection owners = new ScheduleAppointmentOwnerCollection();
+
+        public Schedule()
+        {
+            owners.Schedule = this;
+            DoubleBuffered = true;
+        }
 
         /// <summary>The owners (columns) of a multi-owner schedule.</summary>
         public ScheduleAppointmentOwnerCollection Owners { get { return owners; } }
@@ -230,15 +268,164 @@ namespace Janus.Windows.Schedule
         public TimeHintOnAppointments ShowTimeHintOnAppointments { get; set; }
         public TriState ShowWeekHeaders { get; set; }
         public VerticalScrollBar VerticalScrollBar { get; set; }
+
+        // Settings the calendar view sets and reads back; kept as given.
+        public bool AcceptsTab { get; set; }
+        public bool AllowDragInNonWorkingTime { get; set; } = true;
+        public AllowAppointmentDrag AllowAppointmentDrag { get; set; }
+        public bool CompressWeekEnds { get; set; }
+        public bool ContinuousScroll { get; set; }
+        public int DayColumns { get; set; }
+        public HiddenAppointmentMode HiddenAppointmentMode { get; set; }
+        public HourEvenOdd HourEvenOdd { get; set; }
+        public bool ShowOwnerList { get; set; }
+        public bool ShowOwnersHeader { get; set; }
+        public System.Drawing.Font WeekFont { get; set; }
+        public string AppointmentsPrefix { get; set; } = "";
+        public string CustomDateFormat { get; set; } = "";
+        public ScheduleVisualStyleAreas VisualStyleAreas { get; } = new ScheduleVisualStyleAreas();
+
+        // The names of the fields of the bound list that hold each appointment's values.
+        public string StartTimeMember { get; set; } = "";
+        public string EndTimeMember { get; set; } = "";
+        public string TextMember { get; set; } = "";
+        public string DescriptionMember { get; set; } = "";
+        public string RecurrenceInfoMember { get; set; } = "";
+        public string AppointmentSettingsMember { get; set; } = "";
+
+        /// <summary>Raised when the dates shown change.</summary>
+        public event System.EventHandler DatesChanged;
+
+        /// <summary>The days of the work week and the first day of the week.</summary>
+        public ScheduleDayOfWeek WorkWeek { get; set; } = ScheduleDayOfWeek.Monday | ScheduleDayOfWeek.Tuesday | ScheduleDayOfWeek.Wednesday | ScheduleDayOfWeek.Thursday | ScheduleDayOfWeek.Friday;
+        public ScheduleDayOfWeek FirstDayOfWeek { get; set; } = ScheduleDayOfWeek.Sunday;
+
+        /// <summary>The hours the schedule shades, and the dates that are exceptions to them.</summary>
+        public WorkingHoursSchema WorkingHourSchema { get; } = new WorkingHoursSchema();
+
+        /// <summary>The appointment the program is working on (kept as set).</summary>
+        public ScheduleAppointment CurrentAppointment { get; set; }
+
+        /// <summary>Scrolls the day view to the time: it becomes the first time shown.</summary>
+        public void EnsureVisible(System.TimeSpan time)
+        {
+            FirstVisibleTime = time;
+            Invalidate();
+        }
+
+        // The stand-in lays the dates shown out as a list: for each date a heading row, then a row for each of
+        // its appointments (those its FilterCondition lets through), each RowHeight high.
+        private System.Collections.Generic.List<System.Tuple<System.DateTime, ScheduleAppointment>> Rows()
+        {
+            System.Collections.Generic.List<System.Tuple<System.DateTime, ScheduleAppointment>> rows = new System.Collections.Generic.List<System.Tuple<System.DateTime, ScheduleAppointment>>();
+            foreach (System.DateTime date in dates)
+            {
+                rows.Add(System.Tuple.Create(date, (ScheduleAppointment)null));
+                foreach (ScheduleAppointment a in GetAppointmentsFromDate(date))
+                    if (a.Visible) rows.Add(System.Tuple.Create(date, a));
+            }
+            return rows;
+        }
+
+        private System.Tuple<System.DateTime, ScheduleAppointment> RowAt(int y)
+        {
+            System.Collections.Generic.List<System.Tuple<System.DateTime, ScheduleAppointment>> rows = Rows();
+            int index = RowHeight > 0 ? y / RowHeight : -1;
+            return index >= 0 && index < rows.Count ? rows[index] : null;
+        }
+
+        /// <summary>The appointment at a point of the control, or null.</summary>
+        public ScheduleAppointment GetAppointmentAt(int x, int y)
+        {
+            System.Tuple<System.DateTime, ScheduleAppointment> row = RowAt(y);
+            return row == null ? null : row.Item2;
+        }
+
+        /// <summary>The date under the mouse (the first date shown where there is none).</summary>
+        public System.DateTime GetDateAt()
+        {
+            System.Tuple<System.DateTime, ScheduleAppointment> row = RowAt(PointToClient(MousePosition).Y);
+            return row == null ? Date : row.Item1;
+        }
+
+        /// <summary>The time of day under the mouse: the start of the appointment there, else the first time shown.</summary>
+        public System.TimeSpan GetTimeAt()
+        {
+            System.Tuple<System.DateTime, ScheduleAppointment> row = RowAt(PointToClient(MousePosition).Y);
+            return row != null && row.Item2 != null ? row.Item2.StartTime.TimeOfDay : FirstVisibleTime;
+        }
+
+        /// <summary>What lies under the mouse: an appointment, a date, or nothing past the dates shown.</summary>
+        public HitTest HitTest
+        {
+            get
+            {
+                System.Tuple<System.DateTime, ScheduleAppointment> row = RowAt(PointToClient(MousePosition).Y);
+                if (row == null) return HitTest.BeyondDaysOnView;
+                return row.Item2 != null ? HitTest.Appointment : HitTest.Days;
+            }
+        }
+
+        /// <summary>Draws the dates shown (in their own back colours) with their appointments.</summary>
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            int y = 0;
+            foreach (System.Tuple<System.DateTime, ScheduleAppointment> row in Rows())
+            {
+                System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, y, ClientSize.Width, RowHeight);
+                if (row.Item2 == null)
+                {
+                    System.Drawing.Color back;
+                    if (!dateBackColors.TryGetValue(row.Item1.Date, out back)) back = System.Drawing.SystemColors.Control;
+                    using (System.Drawing.SolidBrush brush = new System.Drawing.SolidBrush(back)) e.Graphics.FillRectangle(brush, bounds);
+                    TextRenderer.DrawText(e.Graphics, row.Item1.ToLongDateString(), Font, bounds, ForeColor, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+                }
+                else
+                {
+                    row.Item2.Bounds = bounds;
+                    string text = (row.Item2.AllDayEvent ? "" : row.Item2.StartTime.ToShortTimeString() + " - " + row.Item2.EndTime.ToShortTimeString() + "  ") + row.Item2.Text;
+                    TextRenderer.DrawText(e.Graphics, text, Font, new System.Drawing.Rectangle(16, y, ClientSize.Width - 16, RowHeight), ForeColor, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+                }
+                y += RowHeight;
+            }
+        }
+
+        /// <summary>The length of a day-view row in minutes, as its Interval gives it.</summary>
+        public int MinuteInterval
+        {
+            get
+            {
+                switch (Interval)
+                {
+                    case Interval.FiveMinutes: case Interval.Minutes5: return 5;
+                    case Interval.TenMinutes: case Interval.Minutes10: return 10;
+                    case Interval.FifteenMinutes: case Interval.Minutes15: return 15;
+                    case Interval.TwentyMinutes: case Interval.Minutes20: return 20;
+                    case Interval.SixtyMinutes: case Interval.Hour: return 60;
+                    case Interval.threeHours: return 180;
+                    case Interval.days: return 1440;
+                    default: return 30;
+                }
+            }
+        }
         public TriState ViewNavigationMode { get; set; }
 
         /// <summary>The first hour row shown at the top of the day view (a row per half hour).</summary>
         public int VerticalScrollPosition { get; set; }
 
-        /// <summary>The number of weeks of dates shown.</summary>
+        private int monthWeeks = 6;
+
+        /// <summary>The number of weeks of dates shown; setting it gives the month view that many weeks.</summary>
         public int Weeks
         {
             get { return (dates.Count + 6) / 7; }
+            set
+            {
+                if (value < 1) return;
+                monthWeeks = value;
+                if (view == ScheduleView.Month) Date = dates.Count > 7 ? dates[7] : Date;
+            }
         }
 
         /// <summary>The dates the schedule shows, first first (today until others are set).</summary>

@@ -5,6 +5,41 @@ namespace Janus.Windows.Schedule
     {
         private readonly System.Collections.Generic.Dictionary<string, object> values = new System.Collections.Generic.Dictionary<string, object>(System.StringComparer.OrdinalIgnoreCase);
 
+        public ScheduleAppointment() { }
+
+        public ScheduleAppointment(System.DateTime startTime, System.DateTime endTime)
+        {
+            StartTime = startTime;
+            EndTime = endTime;
+        }
+
+        public ScheduleAppointment(System.DateTime startTime, System.DateTime endTime, string text)
+            : this(startTime, endTime)
+        {
+            Text = text ?? "";
+        }
+
+        /// <summary>Where the schedule last drew the appointment (empty when it is not shown).</summary>
+        internal System.Drawing.Rectangle Bounds { get; set; }
+
+        /// <summary>The appointment's rectangle in the schedule that shows it.</summary>
+        public System.Drawing.Rectangle GetBounds() { return Bounds; }
+
+        /// <summary>A copy of the appointment with its values.</summary>
+        public ScheduleAppointment Clone()
+        {
+            ScheduleAppointment copy = new ScheduleAppointment(StartTime, EndTime, Text);
+            copy.Description = Description;
+            copy.AllDayEvent = AllDayEvent;
+            copy.Tag = Tag;
+            copy.Owner = Owner;
+            copy.Key = Key;
+            copy.Visible = Visible;
+            copy.BorderColor = BorderColor;
+            foreach (System.Collections.Generic.KeyValuePair<string, object> v in values) copy.values[v.Key] = v.Value;
+            return copy;
+        }
+
         public string Text { get; set; } = "";
 
         public string Description { get; set; } = "";

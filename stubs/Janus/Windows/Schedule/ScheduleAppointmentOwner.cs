@@ -19,6 +19,12 @@ namespace Janus.Windows.Schedule
         public int ImageIndex { get; set; }
         public string Key { get; set; }
 
+        /// <summary>The schedule whose Owners hold this owner (null until it is added).</summary>
+        public Schedule Schedule { get; internal set; }
+
+        /// <summary>The hours this owner's column shades.</summary>
+        public WorkingHoursSchema WorkingHourSchema { get; } = new WorkingHoursSchema();
+
         public override string ToString() { return Text; }
     }
 }

@@ -4,6 +4,16 @@ namespace Janus.Windows.Schedule
 {
     public class ScheduleAppointmentOwnerCollection : System.Collections.Generic.List<ScheduleAppointmentOwner>
     {
+        /// <summary>The schedule the owners belong to.</summary>
+        internal Schedule Schedule { get; set; }
+
+        /// <summary>Adds an owner; it belongs to this collection's schedule from then on.</summary>
+        public new void Add(ScheduleAppointmentOwner owner)
+        {
+            if (owner != null) owner.Schedule = Schedule;
+            base.Add(owner);
+        }
+
         /// <summary>The owner of that key (any case), or null.</summary>
         public ScheduleAppointmentOwner this[string key]
         {

@@ -9,6 +9,9 @@ namespace Janus.Windows.Schedule
         /// <summary>The field's name (the data source item's property).</summary>
         public string Key { get; private set; }
 
+        /// <summary>The data source field the schedule field reads (its key).</summary>
+        public string DataMember { get { return Key; } }
+
         public override string ToString() { return Key; }
     }
 }

@@ -11,5 +11,8 @@ namespace Janus.Windows.Schedule
         {
             get { return Find(f => string.Equals(f.Key, key, System.StringComparison.OrdinalIgnoreCase)); }
         }
+
+        /// <summary>Whether a field of that key (any case) is there.</summary>
+        public bool Contains(string key) { return this[key] != null; }
     }
 }

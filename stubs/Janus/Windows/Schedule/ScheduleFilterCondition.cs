@@ -34,6 +34,17 @@ namespace Janus.Windows.Schedule
 
         public string Key { get; set; }
 
+        /// <summary>The condition as a whole (this one with those joined to it).</summary>
+        public ScheduleFilterCondition FilterCondition { get { return this; } }
+
+        /// <summary>The condition as text: (field operator value) and the conditions joined to it.</summary>
+        public override string ToString()
+        {
+            string text = Field == null ? "" : "(" + Field.Key + " " + ConditionOperator + " " + System.Convert.ToString(Value1) + ")";
+            foreach (ScheduleFilterCondition c in conditions) text += " " + c.LogicalOperator + " " + c;
+            return text;
+        }
+
         /// <summary>True: the condition is met where its test fails.</summary>
         public bool Negation { get; set; }
 

@@ -22,6 +22,7 @@ namespace Janus.Windows.Schedule
         public System.TimeSpan EndTime { get; set; } = System.TimeSpan.FromHours(18);
 
         public LayoutPages LayoutPages { get; set; }
+        public DayViewPrintMode DayViewPrintMode { get; set; }
 
         public string HeaderLeft { get; set; }
         public string HeaderCenter { get; set; }

@@ -11,6 +11,8 @@ namespace Janus.Windows.Schedule
         MonthView = Month,
         DayView = Day,
         WeekView = Week,
-        WorkWeekView = WorkWeek
+        WorkWeekView = WorkWeek,
+        MonthCalendar,
+        Options
     }
 }

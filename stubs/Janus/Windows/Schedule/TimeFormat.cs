@@ -7,6 +7,8 @@ namespace Janus.Windows.Schedule
         Hours24,
         Time12Hour,
         TwelveHours,
-        TwentyFourHours
+        TwentyFourHours,
+        Hour24,
+        PrefixZeros
     }
 }

@@ -5,6 +5,7 @@ namespace Janus.Windows.Schedule
     {
         Never,
         DoNotShow,
-        Start
+        Start,
+        Normal
     }
 }

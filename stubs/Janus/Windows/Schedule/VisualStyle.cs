@@ -6,6 +6,7 @@ namespace Janus.Windows.Schedule
         Standard,
         Simple,
         Office2003,
-        Office2007
+        Office2007,
+        General
     }
 }

@@ -1,15 +1,17 @@
-// Stands in for Janus.Windows.TimeLine.DayOfWeek (outside code that can't be had): the enumeration that the project's declarations name.
+// Stands in for Janus.Windows.TimeLine.DayOfWeek: days of the week as flags, so several combine (a work week,
+// the week-end of a working-hour range).
 namespace Janus.Windows.TimeLine
 {
+    [System.Flags]
     public enum DayOfWeek
     {
-        Friday,
-        Monday,
-        None,
-        Saturday,
-        Sunday,
-        Thursday,
-        Tuesday,
-        Wednesday
+        None = 0,
+        Sunday = 1,
+        Monday = 2,
+        Tuesday = 4,
+        Wednesday = 8,
+        Thursday = 16,
+        Friday = 32,
+        Saturday = 64
     }
 }

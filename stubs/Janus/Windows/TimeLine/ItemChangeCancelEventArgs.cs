@@ -11,5 +11,8 @@ namespace Janus.Windows.TimeLine
         public TimeLineItem Item { get; set; }
         public string PropertyChanged { get; set; }
         public bool Cancel { get; set; }
+
+        /// <summary>The value the changed property is about to take.</summary>
+        public object ProposedValue { get; set; }
     }
 }

@@ -17,6 +17,10 @@ namespace Janus.Windows.TimeLine
         public ConditionOperator ConditionOperator { get; set; }
         public object Value1 { get; set; }
         public bool Enabled { get; set; } = true;
+        /// <summary>The style a matching item takes.</summary>
+        public TimeLineFormatStyle FormatStyle { get; set; } = new TimeLineFormatStyle();
+        /// <summary>The condition in the form of a filter (field, operator, value).</summary>
+        public TimeLineFilterCondition FilterCondition { get; set; }
 
         /// <summary>The image (index in the timeline's image list) a matching item shows (-1: none).</summary>
         public int ImageIndex { get; set; } = -1;

@@ -12,5 +12,7 @@ namespace Janus.Windows.TimeLine
 
         public TimeLineField Field { get; set; }
         public SortOrder SortOrder { get; set; }
+        /// <summary>The group's name: its field's key.</summary>
+        public string Key { get { return Field == null ? "" : Field.Key; } }
     }
 }

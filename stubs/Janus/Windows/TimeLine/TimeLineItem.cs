@@ -6,7 +6,32 @@ namespace Janus.Windows.TimeLine
 
         private readonly System.Collections.Generic.Dictionary<string, object> values = new System.Collections.Generic.Dictionary<string, object>(System.StringComparer.OrdinalIgnoreCase);
 
+        public TimeLineItem() { }
+
+        public TimeLineItem(System.DateTime startTime, System.DateTime endTime)
+        {
+            StartTime = startTime;
+            EndTime = endTime;
+        }
+
         public object Key { get; set; }
+
+        /// <summary>The group row the item is in (set when the time line gives its group rows).</summary>
+        public TimeLineGroupRow ParentRow { get; set; }
+
+        /// <summary>A copy of the item with its values.</summary>
+        public TimeLineItem Clone()
+        {
+            TimeLineItem copy = new TimeLineItem(StartTime, EndTime);
+            copy.Key = Key;
+            copy.Text = Text;
+            copy.Comments = Comments;
+            copy.AllDayEvent = AllDayEvent;
+            copy.Tag = Tag;
+            copy.ParentRow = ParentRow;
+            foreach (System.Collections.Generic.KeyValuePair<string, object> v in values) copy.values[v.Key] = v.Value;
+            return copy;
+        }
         public string Text { get; set; }
         public string Comments { get; set; }
         public System.DateTime StartTime { get; set; }

@@ -1,8 +1,12 @@
-// Stands in for Janus.Windows.TimeLine.Timescale (outside code that can't be had): the enumeration that the project's declarations name.
+// Stands in for Janus.Windows.TimeLine.Timescale: a tier of a time line's time scale: the interval of its cells,
+// how many intervals a cell spans, the format and font of its texts.
 namespace Janus.Windows.TimeLine
 {
-    public enum Timescale
+    public class Timescale
     {
-        None
+        public TimeLineInterval Interval { get; set; } = TimeLineInterval.Day;
+        public int Count { get; set; } = 1;
+        public string CustomFormat { get; set; } = "";
+        public System.Drawing.Font Font { get; set; }
     }
 }

@@ -14,6 +14,8 @@ namespace Janus.Windows.UI
 
         public System.Drawing.Color BackColorGradient { get; set; }
         public float FontSize { get; set; }
+        public string FontName { get; set; }
+        public BackgroundGradientMode BackgroundGradientMode { get; set; }
 
         /// <summary>The opacity of the background (0 opaque as set, 255 transparent).</summary>
         public int Alpha { get; set; }

@@ -53,6 +53,7 @@ namespace Gallanex.AI.Common
         {
             NONE = -1,
             TBL_CONTACT = 0,
+            ACTContact = TBL_CONTACT,
             TBL_ACTIVITY = 1,
             TBL_OPPORTUNITY = 2,
             TBL_COMPANY = 3,

@@ -3,5 +3,7 @@ namespace Janus.Web.GridEX.EditControls
 {
     public class IntegerUpDown : System.Windows.Forms.NumericUpDown
     {
+        /// <summary>The control's inline CSS style entries (name to value), as a web control's Style.</summary>
+        public System.Collections.Specialized.StringDictionary Style { get; } = new System.Collections.Specialized.StringDictionary();
     }
 }

@@ -9,6 +9,9 @@ namespace Janus.Windows.GridEX.EditControls
 
         public bool SaveSettings { get; set; }
 
+        /// <summary>The border drawn round the box, as set.</summary>
+        public Janus.Windows.GridEX.BorderStyle BorderStyle { get; set; }
+
         /// <summary>The data member the checked values are read from.</summary>
         public string ValuesDataMember { get; set; }
     }

@@ -23,6 +23,15 @@ namespace Janus.Windows.GridEX.EditControls
 
         public Janus.Windows.GridEX.VisualStyle VisualStyle { get; set; }
 
+        /// <summary>Raised when the number in the box changes (its text is edited or Value is set).</summary>
+        public event System.EventHandler ValueChanged;
+
+        protected override void OnTextChanged(System.EventArgs e)
+        {
+            base.OnTextChanged(e);
+            if (ValueChanged != null) ValueChanged(this, e);
+        }
+
         /// <summary>The type Value hands the number out as (Decimal where not set).</summary>
         public Janus.Windows.GridEX.NumericEditValueType ValueType { get; set; }
 

@@ -9,6 +9,8 @@ namespace Janus.Windows.UI.CommandBars
         Text,
         TextImage,
         TextOnly,
-        DropDown
+        DropDown,
+        ButtonText,
+        ComboBox
     }
 }

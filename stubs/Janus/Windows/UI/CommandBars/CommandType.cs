@@ -20,6 +20,10 @@ namespace Janus.Windows.UI.CommandBars
         ColorPicker,
         ColorCommand,
         /// <summary>A text shown in the bar (a label).</summary>
-        Text
+        Text,
+        /// <summary>A button that opens a list of commands.</summary>
+        DropDown,
+        /// <summary>A command that holds other commands.</summary>
+        Container
     }
 }

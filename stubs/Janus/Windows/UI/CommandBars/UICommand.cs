@@ -23,6 +23,15 @@ namespace Janus.Windows.UI.CommandBars
             Key = key;
         }
 
+        /// <summary>A copy of a command (its key, text, type, image, tag and state; not its handlers).</summary>
+        public UICommand(UICommand command)
+        {
+            if (command == null) throw new System.ArgumentNullException("command");
+            Key = command.Key; Text = command.Text; Name = command.Name; CommandType = command.CommandType; CategoryName = command.CategoryName;
+            ImageIndex = command.ImageIndex; Image = command.Image; ToolTipText = command.ToolTipText; IsChecked = command.IsChecked; IsEnabled = command.IsEnabled;
+            Tag = command.Tag; TagString = command.TagString; ImageKey = command.ImageKey; Visible = command.Visible;
+        }
+
         public string Key { get; set; }
 
         public string Text { get; set; }
@@ -30,6 +39,8 @@ namespace Janus.Windows.UI.CommandBars
         public string Name { get; set; }
         public CommandType CommandType { get; set; }
         public string CategoryName { get; set; }
+        /// <summary>The place of the command among merged menus.</summary>
+        public int MergeOrder { get; set; }
         public int ImageIndex { get; set; } = -1;
         public System.Drawing.Image Image { get; set; }
         public string ToolTipText { get; set; }

@@ -6,6 +6,10 @@ namespace Janus.Windows.UI.Dock
         Default,
         Simple,
         Dark,
-        Light
+        Light,
+        Flat,
+        Complex,
+        Normal,
+        VisualStudio2005
     }
 }

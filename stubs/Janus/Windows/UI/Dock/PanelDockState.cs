@@ -6,6 +6,8 @@ namespace Janus.Windows.UI.Dock
         Docked,
         Floating,
         AutoHide,
-        AutoHidden
+        AutoHidden,
+        /// <summary>Docked, as callers name it.</summary>
+        Dock = Docked
     }
 }

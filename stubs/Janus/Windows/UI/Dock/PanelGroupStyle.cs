@@ -12,6 +12,8 @@ namespace Janus.Windows.UI.Dock
         HorizontalTiles,
         VerticalTiles,
         TabGroup,
-        Tabbed
+        Tabbed,
+        OutlookNavigator,
+        Default
     }
 }

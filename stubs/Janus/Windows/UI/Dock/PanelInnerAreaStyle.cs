@@ -6,6 +6,8 @@ namespace Janus.Windows.UI.Dock
         Default,
         Window,
         ContainerPanel,
-        UseFormatStyle
+        UseFormatStyle,
+        UseControlBoxColor,
+        UseInheritedColors
     }
 }

@@ -14,5 +14,15 @@ namespace Janus.Windows.UI.Dock
 
         public Janus.Windows.UI.InheritableBoolean BorderCaption { get; set; }
         public System.Drawing.Color BorderPanelColor { get; set; }
+
+        public PanelCaptionStyle CaptionStyle { get; set; }
+        public ActiveCaptionMode ActiveCaptionMode { get; set; }
+        public PanelInnerAreaStyle InnerAreaStyle { get; set; }
+
+        private readonly PanelTabStateStyles tabStateStyles = new PanelTabStateStyles();
+        public PanelTabStateStyles TabStateStyles { get { return tabStateStyles; } }
+
+        private readonly Janus.Windows.UI.FormatStyle darkCaptionFormatStyle = new Janus.Windows.UI.FormatStyle();
+        public Janus.Windows.UI.FormatStyle DarkCaptionFormatStyle { get { return darkCaptionFormatStyle; } }
     }
 }

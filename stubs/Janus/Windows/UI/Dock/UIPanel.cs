@@ -39,7 +39,9 @@ namespace Janus.Windows.UI.Dock
         public Janus.Windows.UI.InheritableBoolean CloseButtonVisible { get; set; }
         public System.Drawing.Point FloatingLocation { get; set; }
         public System.Drawing.Size FloatingSize { get; set; }
-        public string ImageKey { get; set; }
+        public string LargeImageKey { get; set; }
+        public PanelCaptionDisplayMode CaptionDisplayMode { get; set; }
+        public PanelTextAlignment TextAlignment { get; set; }
 
         private readonly Janus.Windows.UI.FormatStyle captionFormatStyle = new Janus.Windows.UI.FormatStyle();
         public Janus.Windows.UI.FormatStyle CaptionFormatStyle { get { return captionFormatStyle; } }

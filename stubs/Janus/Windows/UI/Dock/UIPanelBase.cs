@@ -83,6 +83,9 @@ namespace Janus.Windows.UI.Dock
 
         public Janus.Windows.UI.InheritableBoolean CaptionVisible { get; set; }
 
+        /// <summary>The key of the panel's image in the manager's image list.</summary>
+        public string ImageKey { get; set; }
+
         /// <summary>Docked, floating or auto-hidden; auto-hide follows AutoHide.</summary>
         public PanelDockState DockState
         {

@@ -15,6 +15,17 @@ namespace Janus.Windows.UI.Dock
 
         public PanelGroupStyle GroupStyle { get; set; }
 
+        // Settings kept as set.
+        public Janus.Windows.UI.InheritableBoolean BorderPanel { get; set; }
+        public PanelCaptionStyle CaptionStyle { get; set; }
+        public System.Drawing.Point FloatingLocation { get; set; }
+        public Janus.Windows.UI.InheritableBoolean AutoHideButtonVisible { get; set; }
+        public Janus.Windows.UI.InheritableBoolean CloseButtonVisible { get; set; }
+        public TabAlignment TabAlignment { get; set; }
+        public bool ShowOutlookNavigatorConfigureMenu { get; set; } = true;
+        public int SplitterSize { get; set; } = 4;
+        public PanelTextAlignment TextAlignment { get; set; }
+
         public UIPanelCollection Panels
         {
             get { return panels; }
@@ -25,11 +36,19 @@ namespace Janus.Windows.UI.Dock
 
         private UIPanelBase selectedPanel;
 
-        /// <summary>The panel of the group shown (its first when none was chosen).</summary>
+        /// <summary>Raised when another panel of the group is chosen.</summary>
+        public event PanelActionEventHandler SelectedPanelChanged;
+
+        /// <summary>The panel of the group shown (its first when none was chosen); choosing another raises SelectedPanelChanged.</summary>
         public UIPanelBase SelectedPanel
         {
             get { return selectedPanel ?? (panels.Count > 0 ? panels[0] : null); }
-            set { selectedPanel = value; }
+            set
+            {
+                if (value == SelectedPanel) { selectedPanel = value; return; }
+                selectedPanel = value;
+                if (SelectedPanelChanged != null) SelectedPanelChanged(this, new PanelActionEventArgs(value));
+            }
         }
     }
 }

@@ -90,6 +90,7 @@ namespace Janus.Windows.UI.Dock
         }
 
         public System.Windows.Forms.ImageList ImageList { get; set; }
+        public System.Windows.Forms.ImageList LargeImageList { get; set; }
         public string SettingsKey { get; set; }
         public PanelVisualStyle VisualStyle { get; set; }
 
@@ -103,6 +104,10 @@ namespace Janus.Windows.UI.Dock
         public void EndPanelInfo() { }
         public void AddDockPanelInfo(System.Guid id, PanelGroupStyle groupStyle, PanelDockStyle dockStyle, bool autoHide, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { groupStyle, dockStyle, autoHide, size, visible }; }
         public void AddDockPanelInfo(System.Guid id, System.Guid groupId, int size, bool visible) { panelInfo[id] = new object[] { groupId, size, visible }; }
+        public void AddDockPanelInfo(System.Guid id, System.Guid groupId, PanelGroupStyle groupStyle, bool autoHide, int size, bool visible) { panelInfo[id] = new object[] { groupId, groupStyle, autoHide, size, visible }; }
+
+        /// <summary>The colour of the splitters between panels, kept as set.</summary>
+        public System.Drawing.Color BackColorSplitter { get; set; }
         public void AddDockPanelInfo(System.Guid id, PanelDockStyle dockStyle, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { dockStyle, size, visible }; }
         public void AddFloatingPanelInfo(System.Guid id, System.Drawing.Point location, System.Drawing.Size size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { location, size, visible }; }
         public void AddFloatingPanelInfo(System.Guid id, PanelGroupStyle groupStyle, bool autoHide, System.Drawing.Point location, System.Drawing.Size size, bool visible) { if (!panelInfo.ContainsKey(id)) panelInfo[id] = new object[] { groupStyle, autoHide, location, size, visible }; }

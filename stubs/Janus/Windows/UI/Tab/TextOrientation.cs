@@ -1,5 +1,5 @@
 // Stands in for Janus.Windows.UI.Tab.TextOrientation: the direction of the tab texts.
 namespace Janus.Windows.UI.Tab
 {
-    public enum TextOrientation { Default, Horizontal, Vertical }
+    public enum TextOrientation { Default, Horizontal, Vertical, VerticalRotateRight }
 }

@@ -1,0 +1,66 @@
+Imports System.IO
+Imports Xunit
+Imports Gallanex.Common.Classes
+Imports Gallanex.Common.Classes.Objects
+Imports Gallanex.Common.Utilities
+
+''' <summary>
+''' 088 Gallanex.Sidekick: its main window over the ACT! stand-in's sample data, with the log-on window
+''' and the welcome panel's list of databases.
+''' </summary>
+Public Class SidekickTests
+
+    ''' <summary>The preferences the main window reads (the path its constructor builds).</summary>
+    Private Shared Function Preferences() As Preferences_StandAlone
+        Return New Preferences_StandAlone(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Gallanex Impact V4\" & "\Gallanex.UI.StandAlone\")
+    End Function
+
+    <Fact>
+    Public Sub MainWindowLogsOnThroughTheLogOnWindowAndShowsTheContacts()
+        Dim Data As String = Host.SampleCopy()
+        Dim Prefs As Preferences_StandAlone = Preferences()
+        Prefs.SetValue("AutoLogon", "")
+        Prefs.SetValue("LastPadFile", Data)
+        Prefs.SetValue("StartupViewName", "Contacts")
+        Dim Steps As Timer = Host.OnWindows("frmLogin", CType(Sub(F As Form)
+                                                                 CType(F, Gallanex.Sidekick.frmLogin).UserName = "Alex Reed"
+                                                                 CType(Host.Find(F, "btnOK"), Button).PerformClick()
+                                                             End Sub, Action(Of Form)))
+        Dim Main As New Gallanex.Sidekick.frmSidekick
+        Main.Show()
+        Host.Pump(4000)
+        Steps.Stop()
+
+        Assert.Equal("SideKick 2011 for ACT! - " & Path.GetFileNameWithoutExtension(Data), Main.Text)
+        Assert.NotNull(Host.Find(Main, "usrViewContactList"))
+        ' The user is kept encrypted, as the automatic log-on reads it back.
+        Assert.Equal("Alex Reed", Security.Decrypt(Preferences().GetValue("Lastusr")))
+        Main.Close()
+        File.Delete(Data)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownSavedUserGetsTheLogOnWindowAndTheWelcomePanelListsTheDatabase()
+        Dim Data As String = Host.SampleCopy()
+        Dim Prefs As Preferences_StandAlone = Preferences()
+        Prefs.SetValue("AutoLogon", "TRUE")
+        Prefs.SetValue("Lastusr", Security.Encrypt("Nobody"))
+        Prefs.SetValue("Lastpw", "")
+        Prefs.SetValue("LastPadFile", Data)
+        Prefs.SetValue("DatabaseList", "")
+        Dim Steps As Timer = Host.OnWindows("frmLogin", DialogResult.Cancel)
+        Dim Main As New Gallanex.Sidekick.frmSidekick
+        Main.Show()
+        Host.Pump(3000)
+        Steps.Stop()
+
+        Assert.Equal("SideKick 2011 for ACT!", Main.Text)
+        Assert.True(Host.Find(Main, "pnlWelcome").Visible)
+        Dim List As ListBox = CType(Host.Find(Main, "lbDatabases"), ListBox)
+        Assert.Equal(Data, CStr(CType(List.SelectedItem, ObjectNamed).Value))
+        Assert.Equal(Data, Preferences().GetValue("DatabaseList"))
+
+        Main.Close()
+        File.Delete(Data)
+    End Sub
+End Class
