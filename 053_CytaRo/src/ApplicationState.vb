@@ -1,8 +1,7 @@
+' The add-in's host application, passed to the views as ACT!'s application: its ApplicationState holds
+' the current contact the opportunity list shows by.
 Public Class MyHostApplication
-    Public Property ApplicationState() As ApplicationState
-    Public Sub New()
-        Me.ApplicationState = New ApplicationState
-    End Sub
+    Inherits Act.UI.ActApplication
 End Class
 
 ''' <summary>

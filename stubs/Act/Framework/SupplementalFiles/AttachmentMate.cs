@@ -18,6 +18,8 @@ namespace Act.Framework.SupplementalFiles
         /// <summary>A file of the local file system (the same as File).</summary>
         File_System_Local = File,
         /// <summary>The record the attachment is written with (the history it goes with).</summary>
-        MateToEntity
+        MateToEntity,
+        /// <summary>A mail message saved from the mail program (an Outlook .msg file).</summary>
+        MAPI
     }
 }
