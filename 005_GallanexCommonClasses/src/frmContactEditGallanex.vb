@@ -308,7 +308,7 @@ Partial Public Class frmContactEditGallanex
                 Return True
             Else
                 If Not IO.File.Exists(CurrentLayoutFileName) Then
-                    Dim Designer As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, Me.FindForm(), "CONTACT", Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
+                    Dim Designer As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, Me.FindForm(), "CONTACT", Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
                 End If
                 If System.IO.File.Exists(CurrentLayoutFileName) Then
                     Return True
@@ -1430,7 +1430,7 @@ Partial Public Class frmContactEditGallanex
             ' cancels it.
             If SaveChanges() Then
                 NavBarRemove()
-                Dim Designer As New Gallanex.UI.Designer.DesignerShell(Me.CurrentLayoutFileName, Me, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), False, False)
+                Dim Designer As New Gallanex.UI.Designer.DesignerShell(Me.CurrentLayoutFileName, Me, Me.EntityName, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), False, False)
                 Try
                     Designer.ShowDialog(CType(Me.HostApplication, Form))
                     Try
@@ -1876,8 +1876,7 @@ Partial Public Class frmContactEditGallanex
                                                Nothing, _
                                                Nothing, _
                                                ACTData.ACTTableName.TBL_CUSTOM, _
-                                               Me, _
-                                               PreferencesNetwork)
+                                               Me)
                 Case MathMode.FormClose
 
                     Math.CalcuateOnFormClose(Me.HostApplication,
@@ -1889,8 +1888,7 @@ Partial Public Class frmContactEditGallanex
                                                Nothing, _
                                                Nothing, _
                                                ACTData.ACTTableName.TBL_CUSTOM, _
-                                               Me, _
-                                               PreferencesNetwork)
+                                               Me)
                 Case MathMode.FormOpen
                     Math.CalcuateOnFormOpen(Me.HostApplication,
                                                Me.HostFramework, oDSMathFunctions, EntityBindingSource.Current, Me.EntityManager,
@@ -1901,8 +1899,7 @@ Partial Public Class frmContactEditGallanex
                                                Nothing, _
                                                Nothing, _
                                                ACTData.ACTTableName.TBL_CUSTOM, _
-                                               Me, _
-                                               PreferencesNetwork)
+                                               Me)
                 Case MathMode.All
                     ' Every row is passed, in table order, whatever its open, close or
                     ' field-changed grouping.
@@ -1918,8 +1915,7 @@ Partial Public Class frmContactEditGallanex
                                              Nothing, _
                                              Nothing, _
                                              ACTData.ACTTableName.TBL_CUSTOM, _
-                                             Me, _
-                                             PreferencesNetwork)
+                                             Me)
                     Next
             End Select
         Catch ex As Exception
@@ -1958,8 +1954,7 @@ Partial Public Class frmContactEditGallanex
                                    Nothing, _
                                    Nothing, CustomField, _
                                    ACTData.ACTTableName.TBL_CUSTOM, _
-                                   Me, _
-                                   PreferencesNetwork)
+                                   Me)
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "CalculateMathFunctions: " & ex.Message)

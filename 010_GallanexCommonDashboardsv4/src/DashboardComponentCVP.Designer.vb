@@ -17,7 +17,7 @@ Partial Class DashboardComponentCVP
         Me.ShowFooter = True
         Me.ResumeLayout(False)
 
-        UsrViewCalendarDashBoard = New UsrViewCalendar(ACTApp, ACTApp.ActFramework, EntityViewMode.Dashboard, EntityTabMode.Grid, UsrViewCalendar.ScheduleMode.Calendar)
+        UsrViewCalendarDashBoard = New UsrViewCalendar(ACTApp, ACTApp.ActFramework, EntityViewMode.Dashboard, EntityTabMode.Grid, UsrViewCalendar.ScheduleMode.MonthView)
 
         Me.Controls.Add(UsrViewCalendarDashBoard)
         UsrViewCalendarDashBoard.Visible = True

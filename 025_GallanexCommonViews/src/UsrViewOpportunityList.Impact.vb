@@ -1,6 +1,7 @@
 Option Strict Off
 
 Imports Gallanex.Common.Classes
+Imports Gallanex.Common.GridEx
 Imports Gallanex.Common.Utilities
 
 ' Members of UsrViewOpportunityList that its files and callers use and no copy declares: the constructor the
@@ -14,6 +15,10 @@ Partial Public Class UsrViewOpportunityList
         Me.HostFramework = HostFramework
         Me._EntityViewMode = EntityViewMode
         Me._EntityTabMode = EntityTabMode
+        ' The selectors' rule sets, created as the task list creates its own (the copies declare them only).
+        oDSOpportunityStatus = New Rules : oDSOpportunityProductList = New Rules : oDSOpportunityProcess = New Rules
+        oDSTasksDates = New Rules : oDSTasksAvailUsers = New Rules : oDSTasksOptions = New Rules
+        oDSTasksColorsRules = New Rules : oDSOpportunityID = New Rules
         InitializeComponent()
         If HostApplication Is Nothing Then Return
         ' As the task list's constructor: the preferences, the grid in the list's panel, the process tree in

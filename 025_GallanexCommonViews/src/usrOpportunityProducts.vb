@@ -16,6 +16,7 @@ Imports Janus.Windows.GridEX
 Imports Gallanex.Common.Utilities
 
 Imports Gallanex.Common.Classes
+Imports Gallanex.Common.Classes.Products
 Imports Gallanex.Common.GridEx
 Imports System.ComponentModel
 Imports System.IO

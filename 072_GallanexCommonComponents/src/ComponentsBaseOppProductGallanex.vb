@@ -197,7 +197,7 @@ Public Class ComponentsBaseOppProductGallanex
             LoadPreferences()
 
             If usrComponentControlGeneric Is Nothing Then
-                usrComponentControlGeneric = New usrOpportunityProducts(HostApplication, HostFramework, PreferencesProductList, HostApplicationType.BaseComponent, ApplicationMode.Tool)
+                usrComponentControlGeneric = New usrOpportunityProducts(HostApplication, HostFramework, PreferencesProductList, HostApplicationType.BaseComponent)
 
                 Me.Controls.Add(usrComponentControlGeneric)
                 usrComponentControlGeneric.Dock = System.Windows.Forms.DockStyle.Fill

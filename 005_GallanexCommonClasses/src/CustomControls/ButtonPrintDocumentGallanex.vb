@@ -415,7 +415,7 @@ Namespace CustomControls
 
                     ' prefRow is still Nothing at this point. The template path is the one left
                     ' after the .repx rewrite above.
-                    Document.EntityCreateFromTemplate(Nothing, HostApplication, HostFramework, EntityName, prefRow, EntityManager, EntityBindingSource.Current, contact, oCompany, group, opportunity, Nothing, Me.TemplateNameAndPath, beforeExportVal, afterExportVal, prefDs, True)
+                    Document.EntityCreateFromTemplate(Nothing, HostApplication, HostFramework, EntityName, prefRow, EntityManager, EntityBindingSource.Current, contact, oCompany, group, opportunity, Nothing, Me.TemplateNameAndPath, beforeExportVal, afterExportVal, prefDs, True, True)
                 End If
             Catch ex As Exception
                 ' The inner message, when present, is shown before the outer one.

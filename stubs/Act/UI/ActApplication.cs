@@ -124,8 +124,10 @@ namespace Act.UI
             {
                 new[] { "file", "&File", "print:Print...", "printcurrentwindow:Print Current Screen...", "printselected:Print Selected...", "exit:E&xit" },
                 new[] { "edit", "&Edit" },
+                new[] { "contact", "&Contacts" },
                 new[] { "view", "&View", "contacts:Contacts", "contactlist:Contact List", "companies:Companies", "groups:Groups", "opportunities:Opportunity List", "calendarday:Daily Calendar", "calendarweek:Weekly Calendar", "calendarmonth:Monthly Calendar", "tasklist:Task List", "home:Home", "dashboard:Dashboard" },
                 new[] { "lookup", "&Lookup", "allcontacts:All Contacts", "advanced:Advanced Query..." },
+                new[] { "schedule", "&Schedule", "call:Call...", "meeting:Meeting...", "todo:To-Do..." },
                 new[] { "write", "&Write", "mailmerge:Mail Merge..." },
                 new[] { "report", "&Reports", "reportlist:Report List", "contactreport:Contact Report..." },
                 new[] { "tools", "&Tools" },

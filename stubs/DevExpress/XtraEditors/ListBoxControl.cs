@@ -1,8 +1,10 @@
 // Stands in for DevExpress.XtraEditors.ListBoxControl (outside code that can't be had): the type that the project's declarations name.
 namespace DevExpress.XtraEditors
 {
-    public class ListBoxControl : System.Windows.Forms.ListBox
+    public class ListBoxControl : System.Windows.Forms.ListBox, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         /// <summary>The colours and font the list is drawn with; a fore colour set here is the list's.</summary>
         public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
 

@@ -52,6 +52,9 @@ namespace Act.Framework.Opportunities
             return new Act.Framework.Groups.GroupList(found);
         }
 
+        /// <summary>The product lines of the opportunity, unsorted.</summary>
+        public Act.Framework.CustomEntities.CustomEntityList<OpportunityProduct> GetProducts() { return GetProducts(null); }
+
         /// <summary>The product lines of the opportunity (OpportunityProduct records whose OpportunityIDs hold it).</summary>
         public Act.Framework.CustomEntities.CustomEntityList<OpportunityProduct> GetProducts(Act.Shared.Collections.SortCriteria[] sortCriteria)
         {

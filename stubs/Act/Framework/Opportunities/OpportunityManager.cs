@@ -22,6 +22,8 @@ namespace Act.Framework.Opportunities
             List<Act.Framework.MutableEntities.MutableEntityFieldDescriptor> all = new List<Act.Framework.MutableEntities.MutableEntityFieldDescriptor>();
             foreach (string c in FieldSchema.Columns(framework.Store, "Opportunity"))
                 all.Add(new OpportunityFieldDescriptor(framework.Store, c));
+            foreach (string c in OpportunityFieldDescriptor.SystemFields)
+                all.Add(new OpportunityFieldDescriptor(framework.Store, c));
             return all.ToArray();
         }
         /// <summary>The fields of the Opportunity table.</summary>
@@ -32,6 +34,8 @@ namespace Act.Framework.Opportunities
         {
             List<OpportunityFieldDescriptor> all = new List<OpportunityFieldDescriptor>();
             foreach (string c in FieldSchema.Columns(framework.Store, "Opportunity"))
+                all.Add(new OpportunityFieldDescriptor(framework.Store, c));
+            foreach (string c in OpportunityFieldDescriptor.SystemFields)
                 all.Add(new OpportunityFieldDescriptor(framework.Store, c));
             return all.ToArray();
         }

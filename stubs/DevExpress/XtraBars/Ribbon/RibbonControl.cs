@@ -1,8 +1,10 @@
 // Stands in for DevExpress.XtraBars.Ribbon.RibbonControl (outside code that can't be had): the type that the project's declarations name.
 namespace DevExpress.XtraBars.Ribbon
 {
-    public class RibbonControl : System.Windows.Forms.Control
+    public class RibbonControl : System.Windows.Forms.Control, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         private readonly System.Windows.Forms.FlowLayoutPanel strip = new System.Windows.Forms.FlowLayoutPanel();
 
         public RibbonControl()

@@ -4,6 +4,9 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXValueListItem
     {
+        /// <summary>An empty item; Value and Text are set afterwards.</summary>
+        public GridEXValueListItem() { }
+
         public GridEXValueListItem(object value, string text)
         {
             Value = value;

@@ -20,6 +20,9 @@ namespace DevExpress.XtraRichEdit.API.Native
 
         public string Text { get { return box.Text; } set { box.Text = value; } }
 
+        /// <summary>The whole text's range.</summary>
+        public DocumentRange Range { get { return new DocumentRange(0, box.TextLength); } }
+
         /// <summary>The paragraphs: one per line of the text (an empty text has one).</summary>
         public ParagraphCollection Paragraphs
         {

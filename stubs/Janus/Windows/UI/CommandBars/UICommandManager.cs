@@ -68,6 +68,8 @@ namespace Janus.Windows.UI.CommandBars
         public bool LockCommandBars { get; set; }
         public bool UseThemes { get; set; }
         public bool ShowQuickCustomizeMenu { get; set; } = true;
+        /// <summary>Whether menus drop a shadow (kept as set; the stand-in draws none).</summary>
+        public bool ShowShadowUnderMenus { get; set; } = true;
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }
 
         /// <summary>Shows the menu when the control is right-clicked.</summary>

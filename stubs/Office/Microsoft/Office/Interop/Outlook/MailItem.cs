@@ -12,6 +12,8 @@ namespace Microsoft.Office.Interop.Outlook
         public OlBodyFormat BodyFormat { get; set; }
         public string BCC { get; set; }
         public string HTMLBody { get; set; }
+        /// <summary>The address of the one who sent the message (a received one).</summary>
+        public string SenderEmailAddress { get; set; }
         public Attachments Attachments { get; } = new Attachments();
 
         /// <summary>True once Send was called.</summary>
@@ -24,6 +26,13 @@ namespace Microsoft.Office.Interop.Outlook
         {
             Sent = true;
             lock (SentItems) SentItems.Add(this);
+        }
+
+        /// <summary>Saves the message to the file (the stand-in writes its sender, addressees, subject and body as text,
+        /// whatever the format asked).</summary>
+        public void SaveAs(string Path, object Type = null)
+        {
+            System.IO.File.WriteAllText(Path, "From: " + SenderEmailAddress + "\r\nTo: " + To + "\r\nCC: " + CC + "\r\nSubject: " + Subject + "\r\n\r\n" + Body);
         }
 
         public void Display()

@@ -15,7 +15,12 @@ namespace Microsoft.Office.Interop.Word
         public WdWindowState WindowState { get; set; }
 
         /// <summary>The current selection: a range of the active document's text.</summary>
-        public Range Selection { get; } = new Range();
+        public Selection Selection { get; } = new Selection();
+
+        public Application() { Documents.Application = this; }
+
+        /// <summary>The document worked on: the one activated last, else the one opened last (null with none open).</summary>
+        public Document ActiveDocument { get { return Documents.FindLast(d => d.IsActive) ?? (Documents.Count > 0 ? Documents[Documents.Count - 1] : null); } }
 
         public int Top { get; set; }
 

@@ -4,6 +4,11 @@ namespace Microsoft.Office.Interop.Word
     public class Document
     {
         public Fields Fields { get; } = new Fields();
+
+        public Document() { Fields.Document = this; }
+
+        /// <summary>The Word application the document is open in (null for one not opened through it).</summary>
+        public Application Application { get { return Owner == null ? null : Owner.Application; } }
         public Variables Variables { get; } = new Variables();
         public System.Collections.Generic.List<Hyperlink> Hyperlinks { get; } = new System.Collections.Generic.List<Hyperlink>();
 

@@ -3,6 +3,9 @@ namespace Microsoft.Office.Interop.Word
 {
     public class Documents : System.Collections.Generic.List<Document>
     {
+        /// <summary>The Word application the documents are open in.</summary>
+        internal Application Application;
+
         /// <summary>A new empty document, added to the open ones.</summary>
         public Document Add(object Template = null, object NewTemplate = null, object DocumentType = null, object Visible = null)
         {

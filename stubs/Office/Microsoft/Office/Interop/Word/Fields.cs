@@ -20,6 +20,20 @@ namespace Microsoft.Office.Interop.Word
             return f;
         }
 
+        /// <summary>The document the fields are in.</summary>
+        internal Document Document;
+
+        /// <summary>As Word: a field of the given type at the range, Text being what follows the type's keyword in its code
+        /// (for a DOCVARIABLE field, the variable's name).</summary>
+        public Field Add(Range Range, object Type, object Text = null, object PreserveFormatting = null)
+        {
+            var type = (WdFieldType)System.Convert.ToInt32(Type);
+            var f = new Field(type, (type == WdFieldType.wdFieldDocVariable ? "DOCVARIABLE " : "") + System.Convert.ToString(Text), "");
+            f.Owner = this;
+            items.Add(f);
+            return f;
+        }
+
         public IEnumerator GetEnumerator() { return items.ToArray().GetEnumerator(); }
     }
 }

@@ -8,5 +8,11 @@ namespace Microsoft.Office.Interop.Word
         public Application Application { get; }
         public string Name { get; }
         public string Value { get; set; }
+
+        /// <summary>The document's variables that hold it.</summary>
+        internal Variables Owner;
+
+        /// <summary>Removes the variable from its document.</summary>
+        public void Delete() { if (Owner != null) Owner.Remove(this); }
     }
 }

@@ -31,9 +31,12 @@ namespace Microsoft.Office.Interop.Word
             if (items.Any(v => string.Equals(v.Name, Name, System.StringComparison.OrdinalIgnoreCase)))
                 throw new System.Runtime.InteropServices.COMException("The variable name is already in use.");
             var v = new Variable(application, Name, System.Convert.ToString(Value));
+            v.Owner = this;
             items.Add(v);
             return v;
         }
+
+        internal void Remove(Variable v) { items.Remove(v); }
 
         public IEnumerator GetEnumerator() { return items.ToArray().GetEnumerator(); }
     }

@@ -1,0 +1,29 @@
+Imports Xunit
+Imports Word = Microsoft.Office.Interop.Word
+
+''' <summary>
+''' 053 CytaRo in Word: the add-in module, loaded by the Add-in Express host, puts an ACT! merge field
+''' into the active document as a DOCVARIABLE field over a document variable.
+''' </summary>
+Public Class CytaRoTests
+
+    <Fact>
+    Public Sub AddFieldInsertsAMergeFieldIntoTheActiveDocument()
+        Dim App As New Word.Application
+        Dim Doc As Word.Document = App.Documents.Add()
+        Dim Module1 As New CytaRo.AddinModule
+        Module1.HostApplication = App
+
+        Module1.addField(False, "STAGE", "Stage", "dbo.TBL_OPPORTUNITY", True)
+        ' The same field again, under another display name, replaces its variable's text.
+        Module1.addField(False, "STAGE", "Sales stage", "dbo.TBL_OPPORTUNITY", False)
+
+        Assert.Equal(1, Doc.Variables.Count)
+        Assert.Equal("<TBL_OPPORTUNITY.Sales stage>", Doc.Variables("[ACTFIELD]TBL_OPPORTUNITY.STAGE").Value)
+        Assert.Equal(2, Doc.Fields.Count)
+        Assert.Equal(Word.WdFieldType.wdFieldDocVariable, Doc.Fields(1).Type)
+        Assert.Equal("<TBL_OPPORTUNITY.Sales stage>", Doc.Fields(2).Result.Text)
+        Assert.Equal("Stage:" & vbTab, App.Selection.Text)
+    End Sub
+
+End Class
