@@ -17,7 +17,7 @@ namespace Act.Framework.Opportunities
         public override object GetValue(object entity)
         {
             Opportunity o = entity as Opportunity;
-            if (o == null || System.Array.IndexOf(SystemFields, StoreColumn) < 0) return base.GetValue(entity);
+            if (o == null) return base.GetValue(entity);
             switch (StoreColumn)
             {
                 case "Record Manager": return o.RecordManager;
@@ -35,10 +35,11 @@ namespace Act.Framework.Opportunities
                 case "Private": return o.IsPrivate;
                 case "Access_Level": return o.AccessType;
                 case "PROCESS": return o.Stage == null || o.Stage.Process == null ? null : o.Stage.Process.Name;
-                default:
+                case "ASSOCIATED_WITH":
                     System.Collections.Generic.List<string> names = new System.Collections.Generic.List<string>();
                     foreach (Act.Framework.Contacts.Contact c in o.GetContacts(null)) names.Add(c.FullName);
                     return string.Join(",", names.ToArray());
+                default: return base.GetValue(entity);
             }
         }
     }

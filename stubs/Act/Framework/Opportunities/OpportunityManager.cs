@@ -19,12 +19,7 @@ namespace Act.Framework.Opportunities
         /// <summary>The fields of the Opportunity table.</summary>
         public Act.Framework.MutableEntities.MutableEntityFieldDescriptor[] GetMutableEntityFieldDescriptors()
         {
-            List<Act.Framework.MutableEntities.MutableEntityFieldDescriptor> all = new List<Act.Framework.MutableEntities.MutableEntityFieldDescriptor>();
-            foreach (string c in FieldSchema.Columns(framework.Store, "Opportunity"))
-                all.Add(new OpportunityFieldDescriptor(framework.Store, c));
-            foreach (string c in OpportunityFieldDescriptor.SystemFields)
-                all.Add(new OpportunityFieldDescriptor(framework.Store, c));
-            return all.ToArray();
+            return System.Array.ConvertAll<OpportunityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor>(GetOpportunityFieldDescriptors(), d => d);
         }
         /// <summary>The fields of the Opportunity table.</summary>
         public OpportunityFieldDescriptor[] GetFieldDescriptors() { return GetOpportunityFieldDescriptors(); }
