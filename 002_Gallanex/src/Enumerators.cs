@@ -403,7 +403,9 @@ public static class Enumerators
         // The names the buttons give the same modes.
         ButtonMode = Button,
         EventMode = Event,
-        ToolbarMode = Toolbar
+        ToolbarMode = Toolbar,
+        /// <summary>The settings window's name for an action's button (a new value; it makes a plain button).</summary>
+        ActionDesign = 5
     }
 
     public enum AiMode
@@ -414,7 +416,9 @@ public static class Enumerators
         // The prompt modes PromptRepository stores (by name) that no folder declared; new values.
         Analyze = 4,
         Execute = 5,
-        Query = 6
+        Query = 6,
+        /// <summary>The settings window's research prompts (a new value).</summary>
+        Web = 7
     }
 
     public enum AiReportMode
@@ -565,7 +569,9 @@ public static class Enumerators
         FlatClean = 5,
         HighContrast = 6,
         Modern = 7,
-        Impact = 8
+        Impact = 8,
+        /// <summary>The AI report helper's default style (a new value).</summary>
+        OneParagraphPerRecord = 9
     }
 
     public enum ReportType
@@ -581,7 +587,9 @@ public static class Enumerators
         /// <summary>
         /// No member uses 9, so a stored 9 has no named type.
         /// </summary>
-        Chart = 10
+        Chart = 10,
+        /// <summary>The AI report helper's table report (a new value).</summary>
+        Table = 11
     }
 
     public enum ResizeHandle

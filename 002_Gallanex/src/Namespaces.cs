@@ -44,3 +44,9 @@ namespace DevExpress.XtraPrinting.Drawing { }
 namespace Act.Framework.Reports { }
 namespace DevExpress.Data.NetCompatibility.Extensions { }
 namespace ControlSiteEditor.Settings { }
+namespace DevExpress.XtraGrid.Menu { }
+namespace DevExpress.XtraGrid.Views.Grid.ViewInfo { }
+namespace DevExpress.XtraReports.Parameters { }
+namespace DevExpress.XtraReports.ReportDesigner { }
+namespace Act.FileManager { }
+namespace Act.UI.Forms { }

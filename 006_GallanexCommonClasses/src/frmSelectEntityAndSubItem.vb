@@ -98,7 +98,7 @@ Public Class frmSelectEntityAndSubItem
             uiBtnOK.Enabled = True
             If cEntityName <> String.Empty Then
 
-                usrViewGeneric = New usrViewGeneric(HostApplication, HostFramework, Nothing, Utilities.GallanexEnumorators.EntityViewMode.All, Utilities.GallanexEnumorators.EntityTabMode.CustomEntity, CType(-1, Utilities.GallanexEnumorators.ComponentStyle), ACTData.ACTTableName.TBL_CUSTOM, cEntityName, CType(Preferences, Preferences_Impact), True, "", "", "AttachTO_" & cEntityName, GallanexEnumorators.HostApplicationType.ACT, ApplicationMode)
+                usrViewGeneric = New usrViewGeneric(HostApplication, HostFramework, Nothing, Utilities.GallanexEnumorators.EntityViewMode.All, Utilities.GallanexEnumorators.EntityTabMode.CustomEntity, CType(-1, Utilities.GallanexEnumorators.ComponentStyle), ACTData.ACTTableName.CustomEntity, cEntityName, CType(Preferences, Preferences_Impact), True, "", "", "AttachTO_" & cEntityName, GallanexEnumorators.HostApplicationType.ACT, ApplicationMode)
 
                 Me.pnlView.Controls.Add(usrViewGeneric)
                 usrViewGeneric.RefreshFirstTime()

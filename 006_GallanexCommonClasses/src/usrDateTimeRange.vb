@@ -421,7 +421,7 @@ Public Class usrDateTimeRange
                     Case ACTTableName.LST_GROUP
                         _DBFieldStart = Groups.GetGroupFieldDescriptorByANY(ColumnNameStart, Me.HostFramework)
                     Case ACTTableName.LST_OPPORTUNITY
-                        _DBFieldStart = Opportunities.GetOpportunityFieldDescriptorByANYMutable(ColumnNameStart, Me.HostFramework)
+                        _DBFieldStart = Opportunities.GetOpportunityFieldDescriptorByANYMutable(Me.HostFramework, ColumnNameStart)
                     Case ACTTableName.TBL_CONTACT
                         _DBFieldStart = Contacts.GetContactFieldDescriptorByANY(ColumnNameStart, Me.HostFramework)
                     Case ACTTableName.TBL_COMPANY

@@ -675,7 +675,7 @@ Public Class wzdDropdownCascade
                 FillAvailableList()
                 RefreshUI()
             Else
-                Dim wzd As New wzdSelectTable(Nothing, HostFramework, PickListTable, False, -1)
+                Dim wzd As New Components.wzdSelectTable(Nothing, HostFramework, PickListTable, False, -1)
                 If wzd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     ' Choosing a table clears Fields and CascadingExcelFile. The old mapping is
                     ' dropped, and the table becomes the source.

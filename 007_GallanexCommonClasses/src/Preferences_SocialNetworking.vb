@@ -20,7 +20,7 @@ Public Class Preferences_SocialNetworking
     Private _AppACTDataBaseFilesFolder As String = String.Empty
 
     Private _AppConfigFilename As String = String.Empty
-    Private AssemblyInfo As New Gallanex.Common.Utilities.AssemblyInfo
+    Private AssemblyInfo As New AssemblyInfo
 
     Private oDataSetConfig As New DataSet
 #End Region

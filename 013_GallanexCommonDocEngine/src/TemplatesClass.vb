@@ -85,6 +85,12 @@ Public Class PrinterApi
     Public Const PRINTER_ATTRIBUTE_DEFAULT As Integer = &H4
     Public Const PRINTER_ATTRIBUTE_NETWORK As Integer = &H10
 
+    ''' <summary>The enumeration flags above, as the report designer's printer list names them.</summary>
+    Public Enum PrinterEnumFlags
+        PRINTER_ENUM_LOCAL = &H2
+        PRINTER_ENUM_CONNECTIONS = &H4
+    End Enum
+
     ''' <summary>
     ''' PtrToStructure reads fields in declared order, so that order must match the native layout.
     ''' Do not reorder or insert fields.

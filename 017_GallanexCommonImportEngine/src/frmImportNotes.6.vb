@@ -236,6 +236,7 @@ Partial Public Class frmImportNotes
 
                     ' The new contact is only saved here, after all mapped fields are set.
                     conNew.Update()
+                    conList = Me.gHostApplication.ActFramework.Contacts.GetContactAsContactList(conNew)
                     If LogFile Then Log("Contact Added")
 
                 Else

@@ -175,7 +175,7 @@ Partial Public Class frmImporter
             ' Records are split on LF only. The CR of CRLF line endings is stripped from each data
             ' row further down.
             Dim records() As String = text.Split(CType(vbLf, Char))
-            Dim headerFields() As String = records(0).Split(CType(",", Char))
+            Dim headerFields() As String = records(0).Replace(Convert.ToString(Chr(13)), "").Split(CType(",", Char))
 
             Dim CSVDataTable As New DataTable
 

@@ -3,6 +3,7 @@ Imports System.Data.OleDb
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Data
 Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.Reporting.Data
 
 Partial Public Class frmReportDesigner
     Inherits System.Windows.Forms.Form

@@ -294,7 +294,7 @@ Partial Public Class frmReportDesigner
                 End Select
             End If
             Cursor.Current = Cursors.WaitCursor
-            Report.RunReport(Report.CurrentConnectionString, Report.CurrentDatabase, Report.ReportPath, CurrentUserSecurityRole, ProductMode, Me, String.Empty)
+            Global.Gallanex.Common.Reporting.Report.RunReport(Report.CurrentConnectionString, Report.CurrentDatabase, Report.ReportPath, CurrentUserSecurityRole, ProductMode, Me, String.Empty)
 
         Catch ex As Exception
             LogError.Write(ex, "mnu_ReportRun_ItemClick")

@@ -393,7 +393,7 @@ Partial Class frmReportDesigner
             ' is.
             If ex.Message = "Could not find stored procedure 'dbo.PRC_CLR_GET_ACTIVITIES'." Then
                 If MessageBox.Show("The procedure PRC_CLR_GET_ACTIVITIES is missing in your database." & vbNewLine & vbNewLine & "Do you want to fix this now?", "Query Builder", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                    Dim success As Boolean = Activities.FIX_PRC_CLR_GET_ACTIVITIES(HostFramework)
+                    Activities.FIX_PRC_CLR_GET_ACTIVITIES(HostFramework)
                 End If
 
             Else

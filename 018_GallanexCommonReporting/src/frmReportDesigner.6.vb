@@ -9,6 +9,7 @@ Imports DevExpress.XtraReports.UserDesigner.Native
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Data
 Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.DocEngine
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
 Imports System.Data.SqlClient
 

@@ -262,7 +262,7 @@ Partial Class frmReportDesigner
     ''' members are read.
     ''' </summary>
     Private dtACT_COLUMNS As DataTable 'new 1-28-19
-    Private odtQueryTable As ActiveDatabaseSoftware.ActiveQueryBuilder.Query
+    Private odtQueryTable As Global.Gallanex.Common.Reporting.Query
 
 
     Private CurrentAutoRunFileName As String

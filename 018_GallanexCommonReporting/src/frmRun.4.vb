@@ -242,7 +242,7 @@ Partial Public Class frmRun
         CriteriaControl.BringToFront()
 
         ' Filters are refreshed only on criteria controls bound to this report's path.
-        For Each ctrl As Control In uiPanelFilterContainer.Controls
+        For Each ctrl As System.Windows.Forms.Control In uiPanelFilterContainer.Controls
             If TypeOf ctrl Is CustomControls.usrListDataTables Then
                 If CType(ctrl, CustomControls.usrListDataTables).Report.ReportPath = Me.Report.ReportPath Then
                     CType(ctrl, CustomControls.usrListDataTables).UpdateFilters()
@@ -436,7 +436,7 @@ Partial Public Class frmRun
             If Me.Report.QueryString.LastIndexOf("WHERE ") > -1 Then
             Else
                 'No Original WHERE Clause
-                For Each ctrl As Control In uiPanelFilterContainer.Controls
+                For Each ctrl As System.Windows.Forms.Control In uiPanelFilterContainer.Controls
                     If TypeOf ctrl Is CustomControls.usrListDataTables Then
                         If CType(ctrl, CustomControls.usrListDataTables).Report.ReportPath = Me.Report.ReportPath Then
                             CType(ctrl, CustomControls.usrListDataTables).UpdateFilters()

@@ -115,7 +115,7 @@ Public Class CompilerDynamicVB
 
     Public Function CompileAndRunCode(ByVal VBCodeToExecute As String, ByVal VBNameSpace As String, ByVal VBClassName As String, ByVal VBMethodName As String, ByVal cForm As System.Windows.Forms.Form) As Object
         Try
-            Dim VBCodeDomProvider As New Microsoft.VisualBasic.VBCodeProvider()
+            Dim VBCodeDomProvider As New RoslynVBCodeProvider()
             Dim CompilerResults As System.CodeDom.Compiler.CompilerResults
             Dim oAssembly As System.Reflection.Assembly
             Dim oObject As Object = Nothing

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports Gallanex.Common.Classes
+Imports Math = System.Math
 Imports Gallanex.Common.Utilities
 Imports Act.Shared.Collections
 Imports Act.Framework.Contacts

@@ -13,6 +13,7 @@ Imports Act.UI.Framework
 Imports Act.UI.Framework.Utilities
 
 Imports System
+Imports Math = System.Math
 Imports System.ComponentModel
 Imports System.Data
 Imports System.Globalization

@@ -10,6 +10,8 @@ Imports Gallanex.Common.Utilities.ImportEngineUtilities
 Imports Gallanex.Common.DocEngine
 
 Imports Janus.Windows.GridEX
+Imports LogicalOperator = Act.Framework.Lookups.LogicalOperator
+Imports Math = System.Math
 
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Utilities

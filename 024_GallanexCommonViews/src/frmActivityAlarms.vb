@@ -155,7 +155,7 @@ Public Class frmActivityAlarms
                 If My.Computer.Keyboard.CtrlKeyDown = True And My.Computer.Keyboard.AltKeyDown = True Then
                     EditStyle = Classes.Activities.EditStyle.ACT
                 End If
-                Gallanex.Common.Classes.Activities.EditActivity(Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)
+                Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)
             Else
                 Dim EditStyle As Gallanex.Common.Classes.Activities.EditStyle
                 EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(Me.UsrViewCalendar.odsTypesEditForms, Activity.TypeName)
@@ -164,7 +164,7 @@ Public Class frmActivityAlarms
                     EditStyle = Classes.Activities.EditStyle.ACT
                 End If
 
-                Gallanex.Common.Classes.Activities.EditActivity(Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)
+                Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.UsrViewCalendar.EntityDataMode, Activity, False, EditStyle, extentityManager, relentityManager)
             End If
             ' Only the due grid is reloaded after an edit; the all-alarms grid keeps its old rows.
             Call RefreshAlarmedActivitiesDueList()

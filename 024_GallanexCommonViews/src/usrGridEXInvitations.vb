@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports System.Data
 
-Imports Gallanex.Common.Utilities.LogError
 Imports Gallanex.Common.Wizards
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Database
@@ -94,7 +93,7 @@ Public Class usrGridEXInvitations
 
             If e.Button = Windows.Forms.MouseButtons.Left Then
 
-                Dim grid As GridEX = CType(sender, GridEX)
+                Dim grid As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
                 Dim rowIndex As Short = CShort(grid.RowPositionFromPoint(e.X, e.Y))
 
                 ' Positions below 1 are skipped, so the first row is never added by dragging.

@@ -359,9 +359,9 @@ Partial Public Class usrViewGeneric
             If Not HostFramework.IsLoggedOn Then HostFrameworkLogOn(StartupPadfile, StartupUsername, Security.Decrypt(Startuppw))
             If HostFramework.IsLoggedOn Then
                 Select Case HostTableName
-                    Case ACTTableName.Activities
+                    Case ACTTableName.Activities, ACTTableName.Activity, ACTTableName.TBL_ACTIVITY
                         Gallanex.Common.Classes.Activities.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.Contacts
+                    Case ACTTableName.Contacts, ACTTableName.Contact
                         ' The picker window uses its own, separate default column set for
                         ' contacts.
                         If Me.EntityViewMode = GallanexEnumorators.EntityViewMode.PickerWindow Then
@@ -371,17 +371,17 @@ Partial Public Class usrViewGeneric
                         End If
                     Case ACTTableName.Relationships
                         Gallanex.Common.Classes.Relationships.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.Companies
+                    Case ACTTableName.Companies, ACTTableName.Company
                         Gallanex.Common.Classes.Companies.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                     Case ACTTableName.CustomSubEntity
                         Gallanex.Common.Classes.CustomSubEntity.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, EntityManager, True)
-                    Case ACTTableName.Groups
+                    Case ACTTableName.Groups, ACTTableName.Group
                         Gallanex.Common.Classes.Groups.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                     Case ACTTableName.History
                         Gallanex.Common.Classes.Histories.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.Notes
+                    Case ACTTableName.Notes, ACTTableName.Note
                         Gallanex.Common.Classes.Notes.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.Opportunities
+                    Case ACTTableName.Opportunities, ACTTableName.Opportunity
                         Gallanex.Common.Classes.Opportunities.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                 End Select
             End If

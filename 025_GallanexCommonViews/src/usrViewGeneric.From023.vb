@@ -847,5 +847,53 @@ Partial Public Class usrViewGeneric
 
     End Sub
 
+    ' ---- from 023_GallanexCommonViews/usrViewGeneric.vb and usrViewGeneric.23.vb: the component list's
+    ' constructor (023's usrComponentControlGeneric builds its view with it; it holds the rest of 025's
+    ' 14-argument constructor, which it calls) ----
+    Dim showToolbarComponent As Boolean
+    Dim showModePanelComponent As Boolean
+    Private ApplicationMode As GallanexEnumorators.ApplicationMode
+
+    Public Sub New(HostApplication As Act.UI.ActApplication, HostFramework As Act.Framework.ActFramework, ImpactforACT As Object, EntityViewMode As GallanexEnumorators.EntityViewMode, EntityTabMode As GallanexEnumorators.EntityTabMode, ComponentStyle As GallanexEnumorators.ComponentStyle, HostTableName As ACTTableName, EntityName As String,
+                   ByVal Preferences As Preferences_Impact, ByVal RuntimeMode As Boolean, StartDataSetPath As String, DisconnectedDatabaseName As String, UniquePreferenceFolderName As String, HostApplicationType As GallanexEnumorators.HostApplicationType, lSHowToolbarComp As Boolean, lShowModePanelComp As Boolean, ApplicationMode As GallanexEnumorators.ApplicationMode)
+        Me.New(HostApplication, HostFramework, ImpactforACT, EntityViewMode, EntityTabMode, ComponentStyle, HostTableName, EntityName, Preferences, RuntimeMode, StartDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName, HostApplicationType)
+        Me.ApplicationMode = ApplicationMode
+        showToolbarComponent = lSHowToolbarComp
+        showModePanelComponent = lShowModePanelComp
+    End Sub
+
+
+    ' ---- from 023_GallanexCommonViews/usrViewGeneric.22.vb (its parent entity manager is in no 025 file:
+    ' the name set is the name kept) ----
+    Public Property EntityNameParent As String
+
+
+    ' ---- from 023_GallanexCommonViews/usrViewGeneric.66.vb ----
+    Public Sub ShowAsCompenent()
+        Try
+            ShowToolbar(True)
+
+            Me.pnlSliderStyle.Visible = False
+
+            ' This must come after ShowToolbar(True), which stores TRUE. The stored value ends as
+            ' FALSE while the toolbar stays visible.
+            PreferencesEntity.SetValue("Toolbar.Visible", "FALSE")
+            PreferencesEntity.SetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".Chart.Component.Toolbar.Visible", "FALSE")
+            ' If the chart has not been created yet, only the preference above records that its
+            ' toolbar is hidden.
+            If Not usrChartGeneric Is Nothing Then
+                usrChartGeneric.UiToolbarChart.Visible = False
+            End If
+
+            uiPanelChart.Text = EntityDisplayName
+            uiPanelPivot.Text = EntityDisplayName
+
+            RefreshOptionsUI()
+
+        Catch ex As Exception
+            LogError.Write(ex, "ShowAsCompenent")
+        End Try
+
+    End Sub
 
 End Class

@@ -293,7 +293,10 @@ Partial Class Registration
         Me.BetaReleaseAddon = lBetaRelease
         Me.NetWorkVersionAddon = lNetWorkVersion
         Try
-            Me.RegTableNameAndPath = RegistrationDataPath & "RegistrationDataHost.xml"
+            Select Case Me.PluginMode
+                Case GallanexEnumorators.PluginMode.AI : Me.RegTableNameAndPath = RegistrationDataPath & RegistrationAIHostXML
+                Case Else : Me.RegTableNameAndPath = RegistrationDataPath & "RegistrationDataHost.xml"
+            End Select
             Me.RegTrialMarkerNameAndPath = RegistrationMarkerDataPathPath & sRegFile
             If Not Directory.Exists(Computer.JustPath(RegistrationDataPath)) Then
                 Directory.CreateDirectory(Computer.JustPath(RegistrationDataPath))

@@ -27,7 +27,7 @@ Partial Class usrQueryBuilder
         Me.pnlContainerFillQuery = New System.Windows.Forms.SplitContainer
         Me.QueryBuilder1 = New ActiveDatabaseSoftware.ActiveQueryBuilder.QueryBuilder
         Me.SplitContainerBottom = New System.Windows.Forms.SplitContainer
-        Me.SyntaxEditorControl1 = New Gallanex.Common.Utilities.SyntaxRichTextBox
+        Me.SyntaxEditorControl1 = New Global.Gallanex.Common.Utilities.SyntaxRichTextBox
         Me.panelDashboard = New System.Windows.Forms.Panel
         Me.GridEXDashboard = New Janus.Windows.GridEX.GridEX
         Me.Panel4 = New System.Windows.Forms.Panel
@@ -407,7 +407,7 @@ Partial Class usrQueryBuilder
     Friend WithEvents pnlContainerFillQuery As System.Windows.Forms.SplitContainer
     Private WithEvents QueryBuilder1 As ActiveDatabaseSoftware.ActiveQueryBuilder.QueryBuilder
     Friend WithEvents SplitContainerBottom As System.Windows.Forms.SplitContainer
-    Friend WithEvents SyntaxEditorControl1 As Gallanex.Common.Utilities.SyntaxRichTextBox
+    Friend WithEvents SyntaxEditorControl1 As Global.Gallanex.Common.Utilities.SyntaxRichTextBox
     Friend WithEvents uiBtnExportXMLQuery As System.Windows.Forms.Button
     Friend WithEvents uiBtnExportExcelQuery As System.Windows.Forms.Button
     Friend WithEvents GridEXResultsQuery As Janus.Windows.GridEX.GridEX

@@ -42,7 +42,7 @@ Public Class cSharpEvalProvider
                          ByVal cForm As Form, ByVal CustomSubEntity As Object, ByVal EntityManager As Object,
                          ByVal TestMode As Boolean) As Object
         ' *** Create a code provider
-        Dim provider As CodeDomProvider = CodeDomProvider.CreateProvider("CSharp")
+        Dim provider As CodeDomProvider = New RoslynCSharpCodeProvider
 
         ' *** Setup our compiler parameters - we're not outputing an exe or debug info
         Dim oParameters As New CompilerParameters()
@@ -1384,7 +1384,7 @@ Public Class cSharpEvalProvider
                                    ByVal EntityManager As Object, ByVal TestMode As Boolean,
                                   ByVal Activity As Object) As Object
         ' *** Create a code provider
-        Dim provider As CodeDomProvider = CodeDomProvider.CreateProvider("CSharp")
+        Dim provider As CodeDomProvider = New RoslynCSharpCodeProvider
 
         ' *** Setup our compiler parameters - we're not outputing an exe or debug info
         Dim oParameters As New CompilerParameters()

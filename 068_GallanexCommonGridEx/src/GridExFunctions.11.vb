@@ -142,6 +142,8 @@ Partial Public Class GridExFunctions
         ImpactV5 = 0
         ImpactAOS = 1
         ActiveBlue = 2
+        ' the layout file's own look (the radius lookup's grids; GridExLoadLayouts applies no preset)
+        UpgradeStyle = 3
     End Enum
 
 

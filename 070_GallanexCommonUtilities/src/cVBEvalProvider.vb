@@ -29,7 +29,7 @@ Public Class cVBEvalProvider
     Public Function Eval(ByVal vbCode As String, ByVal cForm As Form, ByVal CustomSubEntity As Object, ByVal TestMode As Boolean) As Object
         Try
             '//Instantiate the  VB code provider
-            Dim vbProvider As New VBCodeProvider
+            Dim vbProvider As New RoslynVBCodeProvider
             Dim cpr As CompilerResults
             Dim Assem As Assembly
             Dim instance As Object = Nothing

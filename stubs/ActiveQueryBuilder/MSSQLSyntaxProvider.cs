@@ -3,5 +3,8 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
 {
     public class MSSQLSyntaxProvider : System.ComponentModel.Component
     {
+        public MSSQLSyntaxProvider() { }
+
+        public MSSQLSyntaxProvider(System.ComponentModel.IContainer container) { if (container != null) container.Add(this); }
     }
 }

@@ -4,5 +4,9 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
     public class OLEDBMetadataProvider : System.ComponentModel.Component
     {
         public System.Data.OleDb.OleDbConnection Connection { get; set; }
+
+        public OLEDBMetadataProvider() { }
+
+        public OLEDBMetadataProvider(System.ComponentModel.IContainer container) { if (container != null) container.Add(this); }
     }
 }

@@ -7,5 +7,13 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
         public string SQL { get; set; } = "";
         public event System.EventHandler SQLUpdated;
         protected virtual void OnSQLUpdated() { SQLUpdated?.Invoke(this, System.EventArgs.Empty); }
+
+        public PlainTextSQLBuilder() { }
+
+        public PlainTextSQLBuilder(System.ComponentModel.IContainer container) { if (container != null) container.Add(this); }
+
+        public bool DynamicIndents { get; set; }
+        public bool DynamicRightMargin { get; set; }
+        public KeywordFormat KeywordFormat { get; set; }
     }
 }

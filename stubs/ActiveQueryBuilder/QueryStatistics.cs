@@ -3,5 +3,8 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
 {
     public class QueryStatistics
     {
+        public System.Collections.Generic.List<OutputColumn> OutputColumns { get; } = new System.Collections.Generic.List<OutputColumn>();
+        public System.Collections.Generic.List<StatisticsDatabaseObject> UsedDatabaseObjects { get; } = new System.Collections.Generic.List<StatisticsDatabaseObject>();
+        public System.Collections.Generic.List<MetadataField> UsedDatabaseObjectColumns { get; } = new System.Collections.Generic.List<MetadataField>();
     }
 }

@@ -3,5 +3,9 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
 {
     public class SQLExpressionItem
     {
+        /// <summary>The expression text, as set.</summary>
+        public string Text { get; set; }
+
+        public string SimpleSQL(object options) { return Text ?? ""; }
     }
 }

@@ -3,5 +3,7 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
 {
     public class SQLFromSource
     {
+        /// <summary>The table or view the source stands for.</summary>
+        public MetadataObject MetadataObject { get; set; }
     }
 }

@@ -37,6 +37,26 @@ Public Class ImpactTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The settings window's Administrator Panel, made as its button makes it, lists the database's users (each in
+    ''' the Designer mode until an administrator changes it); its users grid takes its columns from its layout.
+    ''' </summary>
+    <Fact>
+    Public Sub AdministratorPanelListsTheUsers()
+        Using App As Act.UI.ActApplication = LoggedOn(Host.SampleCopy())
+            Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Path.Combine(Path.GetTempPath(), "impact-" & Guid.NewGuid().ToString("N")) & "/", App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString())
+            Using Panel As New Gallanex.Common.Views.frmAboutImpactAdmin(App, App.ActFramework, Gallanex.Common.Utilities.GallanexEnumorators.PluginMode.Impact, New Gallanex.Common.Classes.ModuleOptions.AvailViewsDataTable(), Preferences)
+                Panel.Show(App)
+                Host.Pump(300)
+                Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(Panel, "GridEXUsers"), Janus.Windows.GridEX.GridEX)
+                Dim Users = Enumerable.Range(0, Grid.RowCount).Select(Function(I) CType(Grid.GetRow(I).DataRow, DataRowView)).ToList()
+                Assert.Equal({"Alex Reed", "Dana Moss", "Sam Ortiz"}, Users.Select(Function(U) CStr(U("UserName"))).OrderBy(Function(N) N).ToArray())
+                Assert.All(Users, Sub(U) Assert.Equal(CInt(Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Designer), CInt(U("AppMode"))))
+                Assert.True(Grid.RootTable.Columns("AppMode").HasValueList)
+            End Using
+        End Using
+    End Sub
+
     Private Shared Function Member(ByVal Bar As Object, ByVal Name As String) As Object
         Return Bar.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Bar)
     End Function

@@ -4,7 +4,7 @@ Imports Plugin = Gallanex.Common.ImportEngine.ImportEngine
 Public Class ImportEnginePluginTests
 
     ''' <summary>The host finds the import engine's plug-in class in its assembly and starts it: OnLoad, then logon (AfterLogon).</summary>
-    <Fact(Skip:="Waits for the full build of Gallanex.Common.Classes' Preferences_GallanexSDK_Custom (ClassesWaitingFull), whose type the plug-in class holds in a field.")>
+    <Fact>
     Public Sub PluginLoadsAtHostStart()
         Dim Plugins = ActHost.PluginLoader.CreatePlugins(GetType(Plugin).Assembly)
         Assert.Contains(Plugins, Function(P) TypeOf P Is Plugin)

@@ -22,7 +22,7 @@ Public Class ImportWizardTests
     ''' A CSV file through the import wizard (its file loader, table page, mapping grid and Finish) into contacts:
     ''' each line becomes a new contact with the mapped fields, with a record of the chosen custom table attached.
     ''' </summary>
-    <Fact(Skip:="Waits for the full builds of Gallanex.Common.Classes (CustomSubEntity, Contacts, Preferences_Impact: ClassesWaitingFull) and Gallanex.Common.Data (SQL: DataWaitingFull), which the wizard calls at run time.")>
+    <Fact>
     Public Sub CsvFileImportsIntoNewContacts()
         Dim Data As String = DataWithCustomTable()
         Dim Before As New DataSet
@@ -72,6 +72,50 @@ Public Class ImportWizardTests
         Assert.Equal(Before.Tables("Contact").Rows.Count + 2, Saved.Tables("Contact").Rows.Count)
         Assert.Equal(2, Saved.Tables("ORDERS").Rows.Count)
         Assert.Contains(Saved.Tables("ORDERS").Rows.Cast(Of DataRow), Function(R) CStr(R("ContactIDs")).Contains(CStr(Jo("ID"))))
+    End Sub
+
+    ''' <summary>
+    ''' A sheet through the notes import wizard (table page, mapping grid, Finish): each row becomes a note of the
+    ''' contact its Contact column names (a contact not found is created). The wizard reads its sheet through Jet's OLE DB provider, which Mono has
+    ''' not, so the test gives the wizard the rows as that read returns them.
+    ''' </summary>
+    <Fact>
+    Public Sub SheetImportsIntoNotesOfContacts()
+        Dim Data As String = Host.SampleCopy()
+        Dim Sheet As New DataSet
+        Dim Rows As DataTable = Sheet.Tables.Add("Table")
+        Rows.Columns.Add("Contact") : Rows.Columns.Add("Note Text") : Rows.Columns.Add("Display Date")
+        Rows.Rows.Add("Lee Carter", "Asked for a quote", "2024-03-05")
+        Rows.Rows.Add("Kim Lowe", "Sent samples", "2024-03-06")
+        Using App As New Act.UI.ActApplication
+            App.Logon(Data, "Alex Reed", "")
+            Dim Wizard As New frmImportNotes(App)
+            Wizard.Show()
+            GetType(frmImportNotes).GetField("gDs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Wizard, Sheet)
+            Dim Tables As ComboBox = CType(Host.Find(Wizard, "cboACTTableName"), ComboBox)
+            Tables.SelectedIndex = Tables.FindStringExact("Contact")
+            Dim Steps As Wizard = CType(Host.Find(Wizard, "ImportWizard"), Wizard)
+            Steps.SelectedPage = CType(Host.Find(Wizard, "wizTables"), WizardPage)
+            Steps.NavigateNext()
+            Wizard.FillDataGridView()
+
+            Dim Grid As DataGridView = CType(Host.Find(Wizard, "DataGridView1"), DataGridView)
+            Dim Map = Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) R.Cells("Table Name").Value & "/" & R.Cells("Table Fields").Value).ToArray()
+            Assert.Equal({"Contact/Contact", "Notes/Note Text", "Notes/Display Date"}, Map)
+
+            Host.OnWindows("MessageBox", DialogResult.OK)
+            Steps.ClickFinish()
+            Assert.False(Wizard.Visible)
+        End Using
+
+        Dim Saved As New DataSet
+        Saved.ReadXml(Data)
+        Dim Lee As String = CStr(Saved.Tables("Contact").Select("FullName = 'Lee Carter'").Single()("ID"))
+        Dim Note As DataRow = Saved.Tables("Note").Select("ContactIDs = '" & Lee & "'").Single()
+        Assert.Equal("Asked for a quote", Note("Text"))
+        Assert.Equal(New Date(2024, 3, 5), CDate(Note("DisplayDate")).Date)
+        Dim Kim As String = CStr(Saved.Tables("Contact").Select("FullName = 'Kim Lowe'").Single()("ID"))
+        Assert.Equal("Sent samples", Saved.Tables("Note").Select("ContactIDs = '" & Kim & "'").Single()("Text"))
     End Sub
 
 End Class

@@ -41,6 +41,19 @@ namespace CustomAIControls
         public bool IsActive { get; set; }
         public PreferencesAI Preferences { get; set; }
 
+        /// <summary>When the script runs by itself (a layout entry's run settings) and the button's place in the run order.</summary>
+        public bool IsRunStartup { get; set; }
+        public bool IsRunShutdown { get; set; }
+        public bool IsActiveFieldChanged { get; set; }
+        public bool IsActiveFormClose { get; set; }
+        public bool IsActiveFormOpen { get; set; }
+        public bool IsRunSchedule { get; set; }
+        public string IsRunScheduleFileName { get; set; }
+        public int OrderID { get; set; }
+
+        /// <summary>True for a button the designer's toolbar has just made, until the script editor has set it up.</summary>
+        public bool RunWizard { get; set; }
+
         /// <summary>The button's name, which is also the text it shows.</summary>
         public string ButtonName
         {

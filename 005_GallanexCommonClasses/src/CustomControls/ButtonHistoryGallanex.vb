@@ -33,7 +33,7 @@ Namespace CustomControls
     ''' has been set, compiles and runs that snippet instead.
     ''' </summary>
     <ToolboxBitmap(GetType(System.Windows.Forms.Button))>
-    Public Class ButtonHistoryGallanex
+    Partial Public Class ButtonHistoryGallanex
         Inherits ButtonGallanex
 
 #Region " NOTES "

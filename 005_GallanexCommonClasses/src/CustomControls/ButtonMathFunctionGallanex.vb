@@ -211,7 +211,7 @@ Namespace CustomControls
                             ' application, not ones linked to the record. Active is set to True on
                             ' the in-memory row just before this call, and this method does not
                             ' save the DataSet back.
-                            CalculateMathRow(HostApplication, HostFramework, dr,
+                            Math.CalculateMathRow(HostApplication, HostFramework, dr,
                                              EntityBindingSource.Current,
                                              EntityManager,
                                              Nothing,
@@ -220,7 +220,7 @@ Namespace CustomControls
                                              HostApplication.ApplicationState.CurrentGroup,
                                              HostApplication.ApplicationState.CurrentOpportunity,
                                              Nothing, ACTData.ACTTableName.TBL_CUSTOM,
-                                             FindForm, Preferences)
+                                             FindForm)
                         End If
                     Next
                 Catch ex As Exception

@@ -25,7 +25,7 @@ Namespace CustomControls
     ''' document engine.
     ''' </summary>
     <ToolboxBitmap(GetType(Button))>
-    Public Class ButtonPrintDocumentGallanex '(* Reference ButtonGallanex for Math Button Approach *)    
+    Partial Public Class ButtonPrintDocumentGallanex '(* Reference ButtonGallanex for Math Button Approach *)    
         Inherits ButtonGallanex
 
 #Region "Properties"

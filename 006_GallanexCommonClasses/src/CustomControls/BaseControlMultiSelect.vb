@@ -1572,9 +1572,9 @@ Partial Public Class BaseControlMultiSelect
             ' kept. A negative amount darkens the colour. With FocusColorVar (−0.1), the default
             ' border (141,179,226) becomes (116,154,200). For example, 141 − 25.5 = 115.5, which
             ' VB's rounding to even turns into 116.
-            Dim red As Integer = Math.Min(255, inColor.R + (255 * inAmount))
-            Dim green As Integer = Math.Min(255, inColor.G + (255 * inAmount))
-            Dim blue As Integer = Math.Min(255, inColor.B + (255 * inAmount))
+            Dim red As Integer = System.Math.Min(255, inColor.R + (255 * inAmount))
+            Dim green As Integer = System.Math.Min(255, inColor.G + (255 * inAmount))
+            Dim blue As Integer = System.Math.Min(255, inColor.B + (255 * inAmount))
             Return Color.FromArgb(inColor.A, IIf(red > 0, red, 0), IIf(green > 0, green, 0), IIf(blue > 0, blue, 0))
         Catch ex As Exception
             LogError.Write(ex, "BaseControl:Lighten")

@@ -25,7 +25,7 @@ Public Class ACTBase
     ''' The type converter supplies the entity names offered in the property grid.
     ''' </summary>
     <CategoryAttribute("ACT!"), BrowsableAttribute(True)> _
-   <TypeConverter(GetType(Gallanex.Common.Classes.ACTTableTypeConverterWithEntity))> _
+   <TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTTableTypeConverterWithEntity))> _
     Public Property EntityName() As String
         Get
             Return _EntityName
@@ -134,7 +134,7 @@ Public Class ACTBase
     ''' <summary>
     ''' The type converter lists the fields of the chosen table; the stored value is the field name.
     ''' </summary>
-    <Browsable(True), Category("ACT!"), Description("Set the ACT! field to bind to"), TypeConverter(GetType(Gallanex.Common.Classes.ACTCustomTableFieldList))> _
+    <Browsable(True), Category("ACT!"), Description("Set the ACT! field to bind to"), TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTCustomTableFieldList))> _
      Public Property ACTField() As String
         Get
             Return _ACTField

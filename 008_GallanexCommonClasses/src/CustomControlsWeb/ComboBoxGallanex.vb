@@ -26,8 +26,8 @@ Public Class ComboBoxGallanex
     ' Custom View variables
     Private _EntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor
     Private _EntityBindingSource As BindingSource
-    Private _EntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex)
-    Private _EntityList As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex)
+    Private _EntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
+    Private _EntityList As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
     Private _EntityIcon As System.Drawing.Icon
     Private _EntityBitMap As System.Drawing.Bitmap
 
@@ -210,11 +210,11 @@ Public Class ComboBoxGallanex
     ''' clears the field.
     ''' </summary>
     <Browsable(False)> _
-    Public Property EntityManager() As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex)
+    Public Property EntityManager() As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
         Get
             Return _EntityManager
         End Get
-        Set(ByVal value As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex))
+        Set(ByVal value As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex))
             _EntityManager = value
             If value Is Nothing Then Exit Property
             RefreshUI(Nothing)
@@ -222,11 +222,11 @@ Public Class ComboBoxGallanex
 
     End Property
     <Browsable(False)> _
-    Public Property EntityList() As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex)
+    Public Property EntityList() As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
         Get
             Return _EntityList
         End Get
-        Set(ByVal value As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomControlsWeb.CustomSubEntityGallanex))
+        Set(ByVal value As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomSubEntityGallanex))
             _EntityList = value
         End Set
     End Property

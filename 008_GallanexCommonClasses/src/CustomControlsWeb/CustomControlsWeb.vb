@@ -542,7 +542,7 @@ Namespace CustomControlsWeb
                         If _EntityName IsNot Nothing And ACTField <> Nothing Then
 
                             Dim cef As CustomEntityFieldDescriptor
-                            cef = Act.Framework.CustomEntities.CustomSubEntity.GetFieldDescriptorByAlias(ACTField, Act.Framework.CustomEntities.CustomSubEntity.GetEntityManager(HostFramework, _EntityName))
+                            cef = CustomSubEntity.GetFieldDescriptorByAlias(ACTField, CustomSubEntity.GetEntityManager(HostFramework, _EntityName))
                             If cef IsNot Nothing Then
                             End If
                         End If
@@ -872,7 +872,7 @@ Namespace CustomControlsWeb
                         If _EntityName IsNot Nothing And ACTField <> Nothing Then
 
                             Dim cef As CustomEntityFieldDescriptor
-                            cef = Act.Framework.CustomEntities.CustomSubEntity.GetFieldDescriptorByAlias(ACTField, Act.Framework.CustomEntities.CustomSubEntity.GetEntityManager(HostFramework, _EntityName))
+                            cef = CustomSubEntity.GetFieldDescriptorByAlias(ACTField, CustomSubEntity.GetEntityManager(HostFramework, _EntityName))
                             If cef IsNot Nothing Then
                             End If
                         End If

@@ -36,6 +36,8 @@ namespace Act.Framework
         /// <summary>The teams of users (calendar teams).</summary>
         public Teams.TeamManager Teams { get; private set; }
 
+        /// <summary>The number of users the licence allows: the stand-in's licence allows every user of its database.</summary>
+        public int GetAllowedUserCount(bool refresh) { return Users == null ? 0 : Users.Users.Length; }
         /// <summary>The edition that runs (see LicenseManager).</summary>
         public Licensing.LicenseManager LicenseManager { get; } = new Licensing.LicenseManager();
         /// <summary>The logged-on user's preferences.</summary>

@@ -32,6 +32,8 @@ namespace Act.UI
         public event EventHandler AfterLogoff;
         public event EventHandler CurrentViewChanged;
         public event ViewEventHandler ViewLoaded;
+        /// <summary>Raised for the view that another view replaces, before it goes.</summary>
+        public event ViewEventHandler ViewUnloaded;
 
         public Act.Framework.ActFramework ActFramework { get; private set; }
         public ActApplicationState ApplicationState { get; private set; }
@@ -351,6 +353,10 @@ namespace Act.UI
         internal void ShowView(string viewName)
         {
             ActView view = new ActView(this, viewName);
+            if (CurrentView != null && ViewUnloaded != null)
+                foreach (ViewEventHandler handler in ViewUnloaded.GetInvocationList())
+                    try { handler(this, new ViewEventArgs(CurrentView)); }
+                    catch (Exception ex) { Console.WriteLine(handler.Method.DeclaringType.FullName + ".ViewUnloaded: " + ex.Message); }
             SetView(view);
             if (ViewLoaded != null)
                 foreach (ViewEventHandler handler in ViewLoaded.GetInvocationList())

@@ -36,7 +36,8 @@ namespace Act.UI
             if (viewName == "Act.UI.IOpportunityView" && state.CurrentOpportunity != null) detail = state.CurrentOpportunity.Record;
             if (detail != null)
             {
-                TableLayoutPanel fields = new TableLayoutPanel { Dock = DockStyle.Fill, ColumnCount = 2, AutoScroll = true };
+                // The record's layout, named as ACT!'s detail panel is (plug-ins add their buttons to it).
+                TableLayoutPanel fields = new TableLayoutPanel { Name = "PanelDetail", Dock = DockStyle.Fill, ColumnCount = 2, AutoScroll = true };
                 foreach (DataColumn c in detail.Row.Table.Columns)
                 {
                     if (c.ColumnName == "ID" || c.DataType == typeof(Guid)) continue;

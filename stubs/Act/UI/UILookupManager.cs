@@ -112,6 +112,14 @@ namespace Act.UI
             return true;
         }
 
+        /// <summary>Makes the contacts of the lookup the current contact lookup (showing the contact list view when asked).</summary>
+        public void LookupContacts(Act.Framework.Lookups.ContactLookup lookup, bool showListView)
+        {
+            if (lookup == null) return;
+            app.SetContactLookup(lookup);
+            if (showListView) app.UIContactManager.ShowListView();
+        }
+
         /// <summary>Makes the companies that meet the criteria the current company lookup.</summary>
         public void LookupCompanies(Act.Framework.Lookups.Criteria[] criteria)
         {

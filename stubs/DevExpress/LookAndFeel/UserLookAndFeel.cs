@@ -3,6 +3,9 @@ namespace DevExpress.LookAndFeel
 {
     public class UserLookAndFeel
     {
+        /// <summary>The look the application's forms and controls take unless they set their own.</summary>
+        public static UserLookAndFeel Default { get; } = new UserLookAndFeel();
+
         public LookAndFeelStyle Style { get; set; } = LookAndFeelStyle.Skin;
         public bool UseDefaultLookAndFeel { get; set; } = true;
 
@@ -14,6 +17,13 @@ namespace DevExpress.LookAndFeel
 
         /// <summary>True: drawn in the Windows theme.</summary>
         public bool UseWindowsXPTheme { get; set; }
+
+        /// <summary>Paints in the named skin.</summary>
+        public void SetSkinStyle(string skinName)
+        {
+            SkinName = skinName;
+            Style = LookAndFeelStyle.Skin;
+        }
 
         /// <summary>Takes the other look-and-feel's style, skin and theme settings.</summary>
         public void Assign(UserLookAndFeel source)

@@ -14,5 +14,10 @@ namespace DevExpress.Skins
         public static bool FormSkinsEnabled { get; private set; }
 
         public static void EnableFormSkins() { FormSkinsEnabled = true; }
+
+        /// <summary>True once MDI child forms may be painted in the skin.</summary>
+        public static bool MdiFormSkinsEnabled { get; private set; }
+
+        public static void EnableMdiFormSkins() { MdiFormSkinsEnabled = true; }
     }
 }

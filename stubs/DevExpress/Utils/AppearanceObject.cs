@@ -67,5 +67,8 @@ namespace DevExpress.Utils
             TextOptions.VAlignment = source.TextOptions.VAlignment;
             TextOptions.WordWrap = source.TextOptions.WordWrap;
         }
+
+        /// <summary>The image shown, as set.</summary>
+        public System.Drawing.Image Image { get; set; }
     }
 }

@@ -8,5 +8,7 @@ namespace DevExpress.Utils
         public bool UseFont { get; set; }
         public bool UseTextOptions { get; set; }
         public bool UseBorderColor { get; set; }
+
+        public bool UseImage { get; set; }
     }
 }

@@ -10,5 +10,9 @@ namespace DevExpress.XtraBars
 
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel();
         public BarManagerProperties PropertiesBar { get; } = new BarManagerProperties();
+        /// <summary>The appearances of the bars of the managers this controller serves.</summary>
+        public BarControllerAppearances AppearancesBar { get; } = new BarControllerAppearances();
+        /// <summary>The name of the paint style the bars draw with (e.g. "OfficeXP").</summary>
+        public string PaintStyleName { get; set; }
     }
 }

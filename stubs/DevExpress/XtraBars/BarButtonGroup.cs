@@ -3,5 +3,7 @@ namespace DevExpress.XtraBars
 {
     public class BarButtonGroup : BarItem
     {
+        /// <summary>The items of the group, in order.</summary>
+        public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection();
     }
 }

@@ -8,5 +8,8 @@ namespace DevExpress.XtraBars
 
         /// <summary>The value shown in the item's editor.</summary>
         public object EditValue { get; set; }
+
+        public int EditWidth { get; set; }
+        public int EditHeight { get; set; }
     }
 }

@@ -26,5 +26,12 @@ namespace DevExpress.XtraBars
             if (!Enabled) return;
             ItemClick?.Invoke(this, new ItemClickEventArgs(this));
         }
+
+        /// <summary>The item's tool tip, as set.</summary>
+        public DevExpress.Utils.SuperToolTip SuperTip { get; set; }
+        public string Description { get; set; }
+        public string Hint { get; set; }
+        public DevExpress.XtraBars.Ribbon.RibbonItemStyles RibbonStyle { get; set; }
+        public BarItemLinkAlignment Alignment { get; set; }
     }
 }

@@ -3,5 +3,9 @@ namespace DevExpress.XtraBars
 {
     public class BarStaticItem : BarItem
     {
+        public BarStaticItemSize AutoSize { get; set; }
+        public int LeftIndent { get; set; }
+        public int RightIndent { get; set; }
+        public int Width { get; set; }
     }
 }

@@ -20,6 +20,16 @@ namespace DevExpress.XtraEditors
             }
         }
 
+        /// <summary>The menu the button drops down (a PopupMenu), shown below it on a click.</summary>
+        public object DropDownControl { get; set; }
+
+        protected override void OnClick(System.EventArgs e)
+        {
+            var menu = DropDownControl as DevExpress.XtraBars.PopupMenu;
+            if (menu != null) menu.ToContextMenuStrip().Show(this, new System.Drawing.Point(0, Height));
+            base.OnClick(e);
+        }
+
         /// <summary>Whether the arrow part of the button shows, as set.</summary>
         public bool ShowArrowButton { get; set; } = true;
 

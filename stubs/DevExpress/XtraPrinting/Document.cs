@@ -3,5 +3,9 @@ namespace DevExpress.XtraPrinting
 {
     public class Document
     {
+        public System.Collections.Generic.List<Page> Pages { get; } = new System.Collections.Generic.List<Page>();
+
+        /// <summary>The document map.</summary>
+        public System.Collections.Generic.List<BookmarkNode> BookmarkNodes { get; } = new System.Collections.Generic.List<BookmarkNode>();
     }
 }

@@ -88,5 +88,24 @@ namespace DevExpress.XtraPrinting
         }
 
         private static string Escape(string text) { return text.Replace("\\", "\\\\").Replace("{", "\\{").Replace("}", "\\}").Replace("\t", "\\tab "); }
+
+        private readonly System.Collections.Generic.Dictionary<PrintingSystemCommand, CommandVisibility> commandVisibility = new System.Collections.Generic.Dictionary<PrintingSystemCommand, CommandVisibility>();
+
+        /// <summary>Raised as printing of the document starts.</summary>
+        public event System.EventHandler<PrintDocumentEventArgs> StartPrint;
+
+        /// <summary>Where the preview shows the command (All unless set).</summary>
+        public void SetCommandVisibility(PrintingSystemCommand command, CommandVisibility visibility) { commandVisibility[command] = visibility; }
+
+        public CommandVisibility GetCommandVisibility(PrintingSystemCommand command)
+        {
+            CommandVisibility v;
+            return commandVisibility.TryGetValue(command, out v) ? v : CommandVisibility.All;
+        }
+
+        /// <summary>The document's pages, with the bricks drawn on them.</summary>
+        public Document Document { get; } = new Document();
+
+        internal void OnStartPrint(PrintDocumentEventArgs e) { StartPrint?.Invoke(this, e); }
     }
 }

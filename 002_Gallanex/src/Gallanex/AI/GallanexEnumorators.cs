@@ -34,7 +34,10 @@ namespace Gallanex.AI {
             Impact = 1,
             DymoLabel = 8000,
             PBX = 8001,
-            AI = 10000
+            AI = 10000,
+            // The hosts AIAU and frmAbout name (the plug-in in ACT! or an add-in); new values.
+            ACT = 10001,
+            AddIn = 10002
         }
         /// <summary>
         /// Negative values mark states without a valid licence; zero is the demo state.
@@ -43,7 +46,13 @@ namespace Gallanex.AI {
             DemoMode = 0,
             Registered = 1,
             Expired = -1,
-            Unregistered = -2
+            Unregistered = -2,
+            // The states AIAU and frmAbout test, with the numbers Gallanex.Common.Utilities gives them (the
+            // registration returns those), and NotSet (no check made yet), a new value.
+            Trial = -4,
+            Licensed = -40,
+            Unknown = -59,
+            NotSet = -100
         }
         public enum SessionType {
             Unknown = -1,
@@ -52,7 +61,10 @@ namespace Gallanex.AI {
             Citrix = 2,
             // The members HelpersSessionEnvironment returns that no folder declared; new values.
             Local = 3,
-            RemoteServer = 4
+            RemoteServer = 4,
+            // AIAU's names for what HelpersSessionEnvironment calls Local and RemoteServer.
+            WindowsClient = Local,
+            WindowsServer = RemoteServer
         }
 
     }

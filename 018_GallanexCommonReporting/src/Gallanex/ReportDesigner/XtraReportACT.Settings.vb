@@ -3,7 +3,7 @@ Imports DevExpress.XtraReports.UI
 Namespace Gallanex.ReportDesigner
 
     ' Members of XtraReportACT that its callers use (the auto-run, the report e-mail and options
-    ' panels) and that no copy of the class holds; written from those callers.
+    ' panels, the run window) and that no copy of the class holds; written from those callers.
     Partial Public Class XtraReportACT
 
         ''' <summary>The e-mail a scheduled run sends the report with: recipients, subject and HTML body.</summary>
@@ -67,6 +67,12 @@ Namespace Gallanex.ReportDesigner
             End Set
         End Property
         Private _HideHeaderFooter As Boolean
+
+        ''' <summary>True: the run window shows the report's criteria but lets no one change them.</summary>
+        Public Property LockCriteria As Boolean = False
+
+        ''' <summary>Whether the filter criteria are printed in the report footer (the run window's check box).</summary>
+        Public Property UseCriteriaInFooter As Boolean = False
 
     End Class
 

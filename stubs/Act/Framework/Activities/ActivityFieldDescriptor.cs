@@ -44,6 +44,8 @@ namespace Act.Framework.Activities
                 case "IsPrivate": return activity.IsPrivate;
                 case "IsTimeless": return activity.IsTimeless;
                 case "OrganizerID": return activity.AccessorId;
+                // the series an activity belongs to: its source's ID, or its own where it is no later occurrence
+                case "RecurSourceActivityId": return activity.RecurSourceActivityId == System.Guid.Empty ? activity.ActivityId : activity.RecurSourceActivityId;
             }
             // types and priorities are filtered by their numbers (ActivityType.ActivityTypeId, ActivityPriority.Id)
             if (Field == ActivityField.Category || Field == ActivityField.Type || Field == ActivityField.TypeId) return activity.TypeId;

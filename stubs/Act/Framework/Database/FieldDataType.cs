@@ -659,6 +659,17 @@ namespace Act.Framework.Database
         CharacterCode,
         Bool,
         TimeStamp,
-        DateTimeTz
+        DateTimeTz,
+        BusinessUnit,
+        GlobalUser,
+        LocalUser,
+        CompanyLink,
+        ContactLink,
+        ContactPhone,
+        CurrencyLink,
+        GroupLink,
+        IconList,
+        LookupTable,
+        Message
     }
 }

@@ -27,6 +27,13 @@ namespace Act.Framework.Lookups
             compares = true;
         }
 
+        /// <summary>A range criterion (between value and value2, both included).</summary>
+        public Criteria(LogicalOperator logicalOperator, int leftParens, int rightParens, CriteriaColumn column, OperatorEnum op, object value, object value2)
+            : this(logicalOperator, leftParens, rightParens, column, op, value)
+        {
+            Value2 = value2;
+        }
+
         /// <summary>How the criterion joins the next one.</summary>
         public LogicalOperator LogicalOperator { get; set; }
 

@@ -99,6 +99,17 @@ namespace Act.Framework.Lookups
             return new ContactLookup(new Act.Framework.Contacts.ContactList(all), framework);
         }
 
+        /// <summary>The contacts of the earlier lookup that also meet the criteria.</summary>
+        public ContactLookup LookupContactsNarrow(Criteria[] criteria, ContactLookup lookup)
+        {
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> meet = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            System.Collections.Generic.List<Act.Framework.Contacts.Contact> matching = new System.Collections.Generic.List<Act.Framework.Contacts.Contact>();
+            foreach (Act.Framework.Contacts.Contact c in new ContactLookup(criteria, framework).GetContacts()) matching.Add(c);
+            foreach (Act.Framework.Contacts.Contact c in lookup.GetContacts())
+                if (matching.Exists(x => x.ID == c.ID)) meet.Add(c);
+            return new ContactLookup(new Act.Framework.Contacts.ContactList(meet), framework);
+        }
+
         public CompanyLookup LookupCompaniesReplace(Criteria[] criteria) { return new CompanyLookup(criteria, framework); }
 
         public GroupLookup LookupGroupsReplace(Criteria[] criteria) { return new GroupLookup(criteria, framework); }

@@ -7,6 +7,8 @@ namespace Act.Framework.Lookups
         /// <summary>ACT!'s name of the blank value (pfMatches with it finds the empty fields).</summary>
         pfBlank = EmptyString,
         /// <summary>No value: the criterion's operator (IsBlank, IsNotBlank) needs none.</summary>
-        NotApplicable
+        NotApplicable,
+        /// <summary>The short name of NotApplicable.</summary>
+        NA = NotApplicable
     }
 }

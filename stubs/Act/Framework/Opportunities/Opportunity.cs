@@ -33,6 +33,17 @@ namespace Act.Framework.Opportunities
         /// <summary>The contacts of the opportunity, unsorted.</summary>
         public Act.Framework.Contacts.ContactList GetContacts() { return GetContacts((Act.Shared.Collections.SortCriteria[])null); }
 
+        /// <summary>The names of the opportunity's contacts, separated by commas.</summary>
+        public string ContactNames
+        {
+            get
+            {
+                System.Collections.Generic.List<string> names = new System.Collections.Generic.List<string>();
+                foreach (Act.Framework.Contacts.Contact c in GetContacts()) names.Add(c.FullName);
+                return string.Join(", ", names.ToArray());
+            }
+        }
+
         /// <summary>The contacts of the opportunity (as GetContacts(sortCriteria)) that pass every filter.</summary>
         public Act.Framework.Contacts.ContactList GetContacts(Act.Shared.Collections.SortCriteria[] sortCriteria, IFilterCriteria[] filterCriteria)
         {

@@ -1,4 +1,4 @@
-// Stand-in for Act.Framework.Roles.Role: a user role; roles of one name are equal.
+// Stand-in for Act.Framework.Roles.Role: a user role; one object per role name, and roles of one name are equal.
 namespace Act.Framework.Roles
 {
     public class Role
@@ -6,6 +6,20 @@ namespace Act.Framework.Roles
         public string Name { get; private set; }
 
         internal Role(string name) { Name = name; }
+
+        private static readonly System.Collections.Generic.Dictionary<string, Role> Known =
+            new System.Collections.Generic.Dictionary<string, Role>(System.StringComparer.OrdinalIgnoreCase);
+
+        /// <summary>The one role object of a name, as callers compare roles with Is.</summary>
+        internal static Role Named(string name)
+        {
+            lock (Known)
+            {
+                Role role;
+                if (!Known.TryGetValue(name, out role)) { role = new Role(name); Known.Add(name, role); }
+                return role;
+            }
+        }
 
         public override bool Equals(object obj)
         {

@@ -5,7 +5,7 @@ namespace Act.Framework.Roles
     {
         internal RoleManager() { }
 
-        public Role Role_Administrator { get { return new Role("Administrator"); } }
-        public Role Role_Manager { get { return new Role("Manager"); } }
+        public Role Role_Administrator { get { return Role.Named("Administrator"); } }
+        public Role Role_Manager { get { return Role.Named("Manager"); } }
     }
 }

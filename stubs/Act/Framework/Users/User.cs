@@ -16,7 +16,7 @@ namespace Act.Framework.Users
         /// <summary>The name the user is shown by: the record's DisplayName, else the user name.</summary>
         public string DisplayName { get { var d = Record.Get<string>("DisplayName", ""); return string.IsNullOrEmpty(d) ? Name : d; } }
 
-        public Act.Framework.Roles.Role Role { get { return new Act.Framework.Roles.Role(Record.Get<string>("Role", "Standard")); } }
+        public Act.Framework.Roles.Role Role { get { return Act.Framework.Roles.Role.Named(Record.Get<string>("Role", "Standard")); } }
 
         internal Guid ContactID { get { return Record.Get<Guid>("ContactID", Guid.Empty); } }
 

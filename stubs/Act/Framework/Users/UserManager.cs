@@ -20,6 +20,12 @@ namespace Act.Framework.Users
             }
         }
 
+        /// <summary>The number of users whose status is Active.</summary>
+        public int ActiveUserCount
+        {
+            get { int n = 0; foreach (User u in Users) if (u.Status == Status.Active) n++; return n; }
+        }
+
         /// <summary>The user of that name (any case), or null.</summary>
         public User GetUser(string userName)
         {

@@ -1,10 +1,15 @@
 // Stands in for Act.Shared.Collections.DataList(Of T): a list of records of one kind, found by position or by
-// the record's ID.
+// the record's ID. Its records are also an IEnumerable(Of T) (for queries); For Each walks them as before.
 namespace Act.Shared.Collections
 {
-    public abstract class DataList<T> : DataList
+    public abstract class DataList<T> : DataList, System.Collections.Generic.IEnumerable<T>
     {
         public T this[int index] { get { return (T)InnerList[index]; } }
+
+        System.Collections.Generic.IEnumerator<T> System.Collections.Generic.IEnumerable<T>.GetEnumerator()
+        {
+            foreach (object item in InnerList) yield return (T)item;
+        }
 
         /// <summary>The position of the record with the ID (IData), -1 when the list has none.</summary>
         public int IndexOfKey(System.Guid id)

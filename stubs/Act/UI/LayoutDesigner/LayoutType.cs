@@ -18,6 +18,11 @@ namespace Act.UI.LayoutDesigner
         ContactDetailView = ContactLayout,
         CompanyDetailView = CompanyLayout,
         GroupDetailView = GroupLayout,
-        OpportunityDetailView = OpportunityLayout
+        OpportunityDetailView = OpportunityLayout,
+        /// <summary>The main window's layout and its standard view menu; read here as the contact layout.</summary>
+        MainForm,
+        StandardViewMenu,
+        /// <summary>The layout whose actions the AI scripts run; read here as the contact layout.</summary>
+        Script
     }
 }

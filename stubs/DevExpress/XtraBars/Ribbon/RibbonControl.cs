@@ -41,8 +41,8 @@ namespace DevExpress.XtraBars.Ribbon
         public bool ShowItemCaptionsInPageHeader { get; set; }
         public DevExpress.Utils.DefaultBoolean ShowPageHeadersInFormCaption { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
         public DevExpress.Utils.DefaultBoolean TransparentEditorsMode { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
-        /// <summary>The control shown below the application button when it is pressed.</summary>
-        public System.Windows.Forms.Control ApplicationButtonDropDownControl { get; set; }
+        /// <summary>The control or application menu shown below the application button when it is pressed.</summary>
+        public object ApplicationButtonDropDownControl { get; set; }
 
         /// <summary>Lays out the first visible page: one button per visible item of its visible groups; a
         /// button click raises the item's ItemClick.</summary>
@@ -79,6 +79,32 @@ namespace DevExpress.XtraBars.Ribbon
         {
             base.OnCreateControl();
             RefreshItems();
+        }
+
+        private DevExpress.XtraBars.BarItemImageOptions applicationButtonImageOptions;
+        private RibbonPage selectedPage;
+
+        public DevExpress.XtraBars.BarItemImageOptions ApplicationButtonImageOptions { get { return applicationButtonImageOptions ?? (applicationButtonImageOptions = new DevExpress.XtraBars.BarItemImageOptions()); } }
+        public string ApplicationButtonText { get; set; }
+        public string ApplicationCaption { get; set; }
+
+        /// <summary>The editor settings the ribbon's edit items use.</summary>
+        public System.Collections.Generic.List<DevExpress.XtraEditors.Repository.RepositoryItem> RepositoryItems { get; } = new System.Collections.Generic.List<DevExpress.XtraEditors.Repository.RepositoryItem>();
+        public RibbonStatusBar StatusBar { get; set; }
+
+        public event System.EventHandler<RibbonPageChangingEventArgs> SelectedPageChanging;
+
+        /// <summary>The page shown; setting it raises SelectedPageChanging first, whose handler may cancel.</summary>
+        public RibbonPage SelectedPage
+        {
+            get { return selectedPage; }
+            set
+            {
+                if (value == selectedPage) return;
+                var e = new RibbonPageChangingEventArgs { Page = value };
+                SelectedPageChanging?.Invoke(this, e);
+                if (!e.Cancel) selectedPage = value;
+            }
         }
     }
 }

@@ -4,5 +4,8 @@ namespace DevExpress.XtraBars.Ribbon
     public class RibbonForm : DevExpress.XtraEditors.XtraForm
     {
         public RibbonControl Ribbon { get; set; }
+
+        /// <summary>The form's ribbon status bar, as set.</summary>
+        public RibbonStatusBar StatusBar { get; set; }
     }
 }

@@ -9,5 +9,9 @@ namespace DevExpress.XtraBars.Ribbon
 
         /// <summary>The page's groups, in order.</summary>
         public RibbonPageGroupCollection Groups { get; } = new RibbonPageGroupCollection();
+
+        private RibbonPageImageOptions imageOptions;
+
+        public RibbonPageImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new RibbonPageImageOptions()); } }
     }
 }

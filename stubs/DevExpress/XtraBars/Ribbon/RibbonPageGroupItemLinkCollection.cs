@@ -3,5 +3,10 @@ namespace DevExpress.XtraBars.Ribbon
 {
     public class RibbonPageGroupItemLinkCollection : DevExpress.XtraBars.BarItemLinkCollection
     {
+        /// <summary>Adds a link to the item; beginGroup starts a new group; the key tips are kept on the link's item only as given.</summary>
+        public DevExpress.XtraBars.BarItemLink Add(DevExpress.XtraBars.BarItem item, bool beginGroup, string keyTip, string dropDownKeyTip, bool assignKeyTip)
+        {
+            return Add(item, beginGroup);
+        }
     }
 }

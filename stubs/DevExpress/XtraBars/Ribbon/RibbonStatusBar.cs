@@ -3,5 +3,9 @@ namespace DevExpress.XtraBars.Ribbon
 {
     public class RibbonStatusBar : System.Windows.Forms.Control
     {
+        public RibbonControl Ribbon { get; set; }
+
+        /// <summary>The items the status bar shows, in order.</summary>
+        public DevExpress.XtraBars.BarItemLinkCollection ItemLinks { get; } = new DevExpress.XtraBars.BarItemLinkCollection();
     }
 }

@@ -14,6 +14,19 @@ namespace DevExpress.XtraEditors.Controls
             ImageIndex = imageIndex;
         }
 
+        /// <summary>An entry with its value, shown text, image options and tag.</summary>
+        public ImageListBoxItem(object value, string description, ImageListBoxItemImageOptions imageOptions, object tag)
+            : this(value, -1)
+        {
+            Description = description;
+            ImageOptions = imageOptions ?? new ImageListBoxItemImageOptions();
+            Tag = tag;
+        }
+
+        public ImageListBoxItemImageOptions ImageOptions { get; set; } = new ImageListBoxItemImageOptions();
+
+        public object Tag { get; set; }
+
         public int ImageIndex { get; set; }
 
         public string Description { get; set; }

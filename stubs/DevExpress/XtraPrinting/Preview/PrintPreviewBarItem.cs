@@ -3,5 +3,8 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class PrintPreviewBarItem : DevExpress.XtraBars.BarButtonItem
     {
+        /// <summary>The controller whose preview the item commands, as set.</summary>
+        public object ContextSpecifier { get; set; }
+        public DevExpress.XtraPrinting.PrintingSystemCommand Command { get; set; }
     }
 }

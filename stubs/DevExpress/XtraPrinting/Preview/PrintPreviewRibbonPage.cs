@@ -3,5 +3,7 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class PrintPreviewRibbonPage : DevExpress.XtraBars.Ribbon.RibbonPage
     {
+        /// <summary>The controller whose preview the page commands, as set.</summary>
+        public object ContextSpecifier { get; set; }
     }
 }

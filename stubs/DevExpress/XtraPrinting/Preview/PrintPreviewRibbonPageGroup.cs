@@ -3,5 +3,9 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class PrintPreviewRibbonPageGroup : DevExpress.XtraBars.Ribbon.RibbonPageGroup
     {
+        /// <summary>The controller whose preview the group commands, as set.</summary>
+        public object ContextSpecifier { get; set; }
+        public PrintPreviewRibbonPageGroupKind Kind { get; set; }
+        public DevExpress.Utils.SuperToolTip SuperTip { get; set; }
     }
 }

@@ -3,5 +3,7 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class PrintPreviewStaticItem : DevExpress.XtraBars.BarStaticItem
     {
+        /// <summary>What the item shows (for example "PageOfPages"), as set.</summary>
+        public string Type { get; set; }
     }
 }

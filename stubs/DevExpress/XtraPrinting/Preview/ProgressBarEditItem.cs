@@ -3,5 +3,7 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class ProgressBarEditItem : DevExpress.XtraBars.BarEditItem
     {
+        /// <summary>The controller whose preview the item shows, as set.</summary>
+        public object ContextSpecifier { get; set; }
     }
 }

@@ -3,5 +3,10 @@ namespace DevExpress.XtraPrinting.Preview
 {
     public class ZoomTrackBarEditItem : DevExpress.XtraBars.BarEditItem
     {
+        /// <summary>The controller whose preview the item zooms, as set.</summary>
+        public object ContextSpecifier { get; set; }
+
+        /// <summary>The lowest and highest zoom, in percent.</summary>
+        public int[] Range { get; set; }
     }
 }

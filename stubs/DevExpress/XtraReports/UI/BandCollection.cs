@@ -31,6 +31,7 @@ namespace DevExpress.XtraReports.UI
             if (b is ReportHeaderBand) return BandKind.ReportHeader;
             if (b is TopMarginBand) return BandKind.TopMargin;
             if (b is BottomMarginBand) return BandKind.BottomMargin;
+            if (b is ReportFooterBand) return BandKind.ReportFooter;
             return BandKind.PageHeader;
         }
 
@@ -38,6 +39,17 @@ namespace DevExpress.XtraReports.UI
         {
             if (item != null && owner != null) item.Parent = owner;
             base.InsertItem(index, item);
+        }
+
+        /// <summary>The band of that name (null when there is none).</summary>
+        public Band this[string name]
+        {
+            get
+            {
+                foreach (Band b in this)
+                    if (b.Name == name) return b;
+                return null;
+            }
         }
     }
 }

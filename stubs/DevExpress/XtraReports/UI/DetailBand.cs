@@ -5,6 +5,9 @@ namespace DevExpress.XtraReports.UI
     {
         public MultiColumn MultiColumn { get; } = new MultiColumn();
 
+        /// <summary>Whether a record's band is kept on one page.</summary>
+        public bool KeepTogether { get; set; }
+
         /// <summary>The fields the band's rows are sorted by.</summary>
         public GroupFieldCollection SortFields { get; } = new GroupFieldCollection();
     }

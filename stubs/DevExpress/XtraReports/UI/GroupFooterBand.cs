@@ -3,5 +3,7 @@ namespace DevExpress.XtraReports.UI
 {
     public class GroupFooterBand : Band
     {
+        /// <summary>The nesting level of the group it closes (0: outermost).</summary>
+        public int Level { get; set; }
     }
 }

@@ -4,5 +4,8 @@ namespace DevExpress.XtraReports.UI
     public class GroupHeaderBand : Band
     {
         public GroupFieldCollection GroupFields { get; } = new GroupFieldCollection();
+
+        /// <summary>The band's nesting level among the group bands (0: outermost).</summary>
+        public int Level { get; set; }
     }
 }

@@ -40,5 +40,16 @@ namespace DevExpress.XtraReports.UI
                 document.Print();
             }
         }
+
+        /// <summary>Asks for a printer in the print dialog and prints on it; returns whether it printed.</summary>
+        public bool? PrintDialog()
+        {
+            using (var dialog = new System.Windows.Forms.PrintDialog { UseEXDialog = true })
+            {
+                if (dialog.ShowDialog() != System.Windows.Forms.DialogResult.OK) return false;
+                Print();
+                return true;
+            }
+        }
     }
 }

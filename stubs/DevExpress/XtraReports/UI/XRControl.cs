@@ -45,6 +45,23 @@ namespace DevExpress.XtraReports.UI
         /// <summary>The control's properties bound to data members.</summary>
         public XRBindingCollection DataBindings { get; } = new XRBindingCollection();
 
+        /// <summary>The control's expression bindings (property, event, expression), as set.</summary>
+        public System.Collections.Generic.List<ExpressionBinding> ExpressionBindings { get; } = new System.Collections.Generic.List<ExpressionBinding>();
+
+        /// <summary>Which page edges the control keeps its distance to when the page width changes, as set.</summary>
+        public HorizontalAnchorStyles AnchorHorizontal { get; set; }
+
+        /// <summary>The control whose bookmark is the parent of this one's in the document map.</summary>
+        public XRControl BookmarkParent { get; set; }
+
+        /// <summary>Puts the control last among its parent's controls, so that it is drawn on top.</summary>
+        public void BringToFront()
+        {
+            if (Parent == null || !Parent.Controls.Contains(this)) return;
+            Parent.Controls.Remove(this);
+            Parent.Controls.Add(this);
+        }
+
         /// <summary>The summary the control shows (none: the bound value).</summary>
         public XRSummary Summary { get; set; } = new XRSummary();
 
@@ -85,5 +102,12 @@ namespace DevExpress.XtraReports.UI
 
         public event System.Drawing.Printing.PrintEventHandler BeforePrint;
         protected virtual void OnBeforePrint(System.Drawing.Printing.PrintEventArgs e) { BeforePrint?.Invoke(this, e); }
+
+        /// <summary>The control's place, as a point (the same as LocationFloat).</summary>
+        public System.Drawing.PointF LocationF
+        {
+            get { return new System.Drawing.PointF(LeftF, TopF); }
+            set { LocationFloat = new DevExpress.Utils.PointFloat(value.X, value.Y); }
+        }
     }
 }

@@ -3,5 +3,7 @@ namespace DevExpress.XtraReports.UI
 {
     public class XRLabel : XRControl
     {
+        /// <summary>Whether the text may take several lines.</summary>
+        public bool Multiline { get; set; }
     }
 }

@@ -2,10 +2,13 @@
 // of cells.
 namespace DevExpress.XtraReports.UI
 {
-    public class XRTable : XRControl
+    public class XRTable : XRControl, System.Collections.IEnumerable
     {
         public XRTable() { Rows = new XRTableRowCollection(this); }
 
         public XRTableRowCollection Rows { get; private set; }
+
+        /// <summary>The table's rows, in order.</summary>
+        public System.Collections.IEnumerator GetEnumerator() { return Rows.GetEnumerator(); }
     }
 }

@@ -5,11 +5,14 @@ using System.Xml.Linq;
 
 namespace DevExpress.XtraReports.UI
 {
-    public class XtraReport : Band
+    public class XtraReport : XtraReportBase, System.ComponentModel.ISupportInitialize
     {
-        public XtraReport() { Bands = new BandCollection(this); }
+        public XtraReport() { }
 
-        public BandCollection Bands { get; }
+        /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public object DataSource { get; set; }
         public string DataMember { get; set; }
         public string DisplayName { get; set; }
@@ -39,6 +42,12 @@ namespace DevExpress.XtraReports.UI
         /// <summary>The page width in hundredths of an inch: US Letter, turned when Landscape.</summary>
         public int PageWidth { get { return Landscape ? 1100 : 850; } }
         public int PageHeight { get { return Landscape ? 850 : 1100; } }
+
+        /// <summary>The page width (as PageWidth).</summary>
+        public float PageWidthF { get { return PageWidth; } }
+
+        /// <summary>The paper size, as set (the stand-in's pages are US Letter).</summary>
+        public DevExpress.Drawing.Printing.DXPaperKind PaperKind { get; set; } = DevExpress.Drawing.Printing.DXPaperKind.Letter;
 
         public XRWatermark Watermark { get; } = new XRWatermark();
         public WatermarkCollection Watermarks { get; } = new WatermarkCollection();
@@ -91,6 +100,39 @@ namespace DevExpress.XtraReports.UI
             foreach (var p in root.Elements("Property"))
                 serializer.Values[(string)p.Attribute("Name")] = (string)p.Attribute("Value");
             DeserializeProperties(serializer);
+        }
+
+        /// <summary>Saves the layout (as SaveLayout to a file) to the stream.</summary>
+        public void SaveLayout(System.IO.Stream stream)
+        {
+            string file = System.IO.Path.GetTempFileName();
+            try
+            {
+                SaveLayout(file);
+                byte[] bytes = System.IO.File.ReadAllBytes(file);
+                stream.Write(bytes, 0, bytes.Length);
+            }
+            finally { System.IO.File.Delete(file); }
+        }
+
+        /// <summary>Saves the layout to the file; throwOnError False: a failure to write is passed over.</summary>
+        public void SaveLayout(string fileName, bool throwOnError)
+        {
+            try { SaveLayout(fileName); }
+            catch (System.Exception) { if (throwOnError) throw; }
+        }
+
+        /// <summary>Loads the layout (as LoadLayout) from the stream; throwOnError False: a layout that can't be read is passed over.</summary>
+        public void LoadLayoutFromXml(System.IO.Stream stream, bool throwOnError)
+        {
+            string file = System.IO.Path.GetTempFileName();
+            try
+            {
+                using (var copy = System.IO.File.Create(file)) stream.CopyTo(copy);
+                LoadLayout(file);
+            }
+            catch (System.Exception) { if (throwOnError) throw; }
+            finally { System.IO.File.Delete(file); }
         }
     }
 }

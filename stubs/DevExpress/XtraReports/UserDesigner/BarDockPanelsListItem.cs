@@ -3,5 +3,9 @@ namespace DevExpress.XtraReports.UserDesigner
 {
     public class BarDockPanelsListItem : DevExpress.XtraBars.BarListItem
     {
+        public XRDesignDockManager DockManager { get; set; }
+        public bool ShowCustomizationItem { get; set; }
+        public bool ShowDockPanels { get; set; }
+        public bool ShowToolbars { get; set; }
     }
 }

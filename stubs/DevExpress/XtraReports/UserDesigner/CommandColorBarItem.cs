@@ -3,5 +3,6 @@ namespace DevExpress.XtraReports.UserDesigner
 {
     public class CommandColorBarItem : CommandBarItem
     {
+        public DevExpress.Utils.DefaultBoolean CloseSubMenuOnClickMode { get; set; }
     }
 }

@@ -3,5 +3,6 @@ namespace DevExpress.XtraReports.UserDesigner
 {
     public class XRDesignRibbonPageGroup : DevExpress.XtraBars.Ribbon.RibbonPageGroup
     {
+        public XRDesignRibbonPageGroupKind Kind { get; set; }
     }
 }

@@ -26,5 +26,11 @@ namespace Janus.Windows.EditControls
         public System.Drawing.Color Office2007CustomColor { get; set; }
 
         public Janus.Windows.UI.VisualStyle VisualStyle { get; set; }
+
+        /// <summary>How the border is drawn, as set.</summary>
+        public Janus.Windows.UI.Appearance Appearance { get; set; }
+
+        /// <summary>The button's look in its states, as set.</summary>
+        public UIButtonStateStyles StateStyles { get; } = new UIButtonStateStyles();
     }
 }

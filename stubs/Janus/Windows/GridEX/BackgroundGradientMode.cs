@@ -8,6 +8,8 @@ namespace Janus.Windows.GridEX
         Vertical,
         DiagonalForward,
         DiagonalBackward,
-        ForwardDiagonal
+        ForwardDiagonal,
+        /// <summary>One colour, no gradient.</summary>
+        Solid
     }
 }

@@ -27,6 +27,21 @@ namespace Janus.Windows.GridEX
         FilterRowHelpText,
         InEditModeHint,
         FilterRowValueSelectorEmptyText,
-        FilterRowInputPrompt
+        FilterRowInputPrompt,
+        /// <summary>The names of the information views' texts (group box prompt, empty value, filter operators).</summary>
+        NoneAdd,
+        EmptyValue,
+        FilterContains,
+        FilterContainsData,
+        FilterDoesNotContain,
+        FilterDoesNotContainData,
+        FilterEndsWith,
+        FilterEqualTo,
+        FilterGreaterThan,
+        FilterGreaterThanOrEqualTo,
+        FilterLessThan,
+        FilterLessThanOrEqualTo,
+        FilterNotEqualTo,
+        FilterStartsWith
     }
 }

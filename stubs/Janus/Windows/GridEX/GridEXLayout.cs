@@ -21,5 +21,25 @@ namespace Janus.Windows.GridEX
 
         /// <summary>Takes the grid's present state into the layout (the stand-in's layout keeps what was set on it).</summary>
         public void Update() { }
+
+        /// <summary>Adds to the table the root-table columns the layout text names, in the form GridEX.SaveLayoutFile
+        /// writes (key, field, caption, visibility, width); a layout without text adds none.</summary>
+        internal void FillColumns(GridEXTable table)
+        {
+            if (string.IsNullOrEmpty(LayoutString)) return;
+            System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
+            doc.LoadXml(LayoutString);
+            foreach (System.Xml.XmlElement e in doc.SelectNodes("/GridEXLayoutData/RootTable/Column"))
+            {
+                GridEXColumn c = new GridEXColumn(e.GetAttribute("Key"));
+                if (e.HasAttribute("DataMember")) c.DataMember = e.GetAttribute("DataMember");
+                if (e.HasAttribute("Caption")) c.Caption = e.GetAttribute("Caption");
+                bool visible;
+                if (bool.TryParse(e.GetAttribute("Visible"), out visible)) c.Visible = visible;
+                int width;
+                if (int.TryParse(e.GetAttribute("Width"), out width)) c.Width = width;
+                table.AddColumn(c);
+            }
+        }
     }
 }

@@ -13,6 +13,8 @@ namespace Janus.Windows.GridEX
         VisibleAlways = Always,
         Hide = Never,
         VisibleExpanded = ExpandedGroup,
-        Automatic = 4
+        Automatic = 4,
+        /// <summary>Totals shown in card view.</summary>
+        Cards = 5
     }
 }

@@ -9,6 +9,8 @@ namespace Janus.Windows.GridEX
         Custom,
         System,
         Gray,
-        SilverGreen
+        SilverGreen,
+        /// <summary>The colours the grid's own format styles give.</summary>
+        ObjectDefined
     }
 }

@@ -21,6 +21,7 @@ namespace Janus.Windows.GridEX
         GroupRows = 8192,
         ButtonControls = 16384,
         TreeGliphs = 32768,
+        GroupHeaders = 65536,
         /// <summary>The column headers (Headers).</summary>
         ColumnHeaders = Headers,
         All = Headers | FilterBar | GroupByBox | ControlBorder | ControlBorders | GridLinesColumns | HeaderGroupByBox | ScrollBarColumns | ScrollBars

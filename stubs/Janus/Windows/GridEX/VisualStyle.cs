@@ -15,6 +15,7 @@ namespace Janus.Windows.GridEX
         Standard,
         VS2005,
         Windows7,
-        XP
+        XP,
+        MultipleDocument
     }
 }

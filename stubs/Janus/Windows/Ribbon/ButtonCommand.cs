@@ -3,5 +3,7 @@ namespace Janus.Windows.Ribbon
 {
     public class ButtonCommand : CommandBase
     {
+        /// <summary>The icon of the command drawn large (the large image list's image where none is set).</summary>
+        public System.Drawing.Icon LargeIcon { get; set; }
     }
 }

@@ -11,9 +11,9 @@ using Janus.Windows.Ribbon.Design;
 namespace Janus.Windows.Ribbon
 {
     [Designer("Janus.Windows.Ribbon.Design.RibbonDesigner, Janus.Windows.Ribbon.Design")]
-    public class Ribbon : System.Windows.Forms.UserControl
+    public class Ribbon : System.Windows.Forms.UserControl, ISupportInitialize
     {
-        internal const int TabStripHeight = 24;
+        internal const int DefaultTabStripHeight = 24;
         internal const int GroupsHeight = 92;
         internal const int CaptionHeight = 16;
         internal const int ControlBoxWidth = 40;
@@ -44,7 +44,7 @@ namespace Janus.Windows.Ribbon
         {
             tabs = new RibbonItemCollection<RibbonTab>(this);
             Dock = DockStyle.Top;
-            Height = TabStripHeight + GroupsHeight;
+            Height = DefaultTabStripHeight + GroupsHeight;
         }
 
         private readonly ButtonCommand helpButton = new ButtonCommand();
@@ -70,6 +70,53 @@ namespace Janus.Windows.Ribbon
         public Color OfficeCustomColor { get; set; }
 
         public bool ShowCustomizeButton { get; set; } = true;
+
+        private int tabStripHeight = DefaultTabStripHeight;
+        private bool showControlBoxButton = true;
+        private System.Drawing.Icon controlBoxIcon;
+        private readonly ControlBoxMenu controlBoxMenu = new ControlBoxMenu();
+
+        /// <summary>The designer's initialization: the layout waits until EndInit.</summary>
+        public void BeginInit()
+        {
+            SuspendLayout();
+        }
+
+        public void EndInit()
+        {
+            ResumeLayout(true);
+            Invalidate();
+        }
+
+        /// <summary>The height of the tab strip (0 shows the groups alone).</summary>
+        public int TabStripHeight
+        {
+            get { return tabStripHeight; }
+            set { tabStripHeight = Math.Max(0, value); PerformLayout(); Invalidate(); }
+        }
+
+        /// <summary>Whether the file menu button is shown (where the look or ControlBoxMode has one).</summary>
+        public bool ShowControlBoxButton
+        {
+            get { return showControlBoxButton; }
+            set { showControlBoxButton = value; PerformLayout(); Invalidate(); }
+        }
+
+        /// <summary>The icon drawn on the file menu button.</summary>
+        public System.Drawing.Icon ControlBoxIcon
+        {
+            get { return controlBoxIcon; }
+            set { controlBoxIcon = value; Invalidate(); }
+        }
+
+        /// <summary>The menu of the file menu button.</summary>
+        public ControlBoxMenu ControlBoxMenu
+        {
+            get { return controlBoxMenu; }
+        }
+
+        /// <summary>Whether the quick-access bar offers its customize menu.</summary>
+        public bool ShowQuickCustomizeMenu { get; set; } = true;
 
         /// <summary>The component that shows the commands' super tips.</summary>
         public Janus.Windows.Common.JanusSuperTip SuperTipComponent
@@ -140,8 +187,8 @@ namespace Janus.Windows.Ribbon
         {
             get
             {
-                return controlBoxMode == ControlBoxMode.FileMenuAndControlBox
-                    || controlBoxMode == ControlBoxMode.Automatic && visualStyle == VisualStyle.Office2007;
+                return showControlBoxButton && (controlBoxMode == ControlBoxMode.FileMenuAndControlBox
+                    || controlBoxMode == ControlBoxMode.Automatic && visualStyle == VisualStyle.Office2007);
             }
         }
 
@@ -326,7 +373,11 @@ namespace Janus.Windows.Ribbon
             ArrangeItems();
             Graphics g = e.Graphics;
             if (!controlBoxBounds.IsEmpty)
+            {
                 g.FillEllipse(SystemBrushes.Highlight, controlBoxBounds.X + 8, 0, TabStripHeight, TabStripHeight - 1);
+                if (controlBoxIcon != null && TabStripHeight > 2)
+                    g.DrawIcon(controlBoxIcon, new Rectangle(controlBoxBounds.X + 10, 1, TabStripHeight - 2, TabStripHeight - 2));
+            }
             if (backstageMenu != null && !backstageMenu.bounds.IsEmpty)
             {
                 g.FillRectangle(SystemBrushes.Highlight, backstageMenu.bounds);

@@ -80,7 +80,24 @@ namespace Gallanex.AI.Common
             Company = TBL_COMPANY,
             Group = TBL_GROUP,
             Opportunity = TBL_OPPORTUNITY,
-            CustomTable = TBL_CUSTOM
+            CustomTable = TBL_CUSTOM,
+            // The names AIAU, frmAbout and frmScriptEdit give the same tables (in their preference keys
+            // Name.SEND..., Name.FIELDS.SHARED, which Data reads by the TBL_ names: one value, one key).
+            CONTACT = TBL_CONTACT,
+            Contacts = TBL_CONTACT,
+            COMPANY = TBL_COMPANY,
+            Companies = TBL_COMPANY,
+            CONTACTGROUP = TBL_GROUP,
+            NOTES = TBL_NOTE,
+            CONTACTNOTES = TBL_NOTE,
+            HISTORIES = TBL_HISTORY,
+            HISTORY = TBL_HISTORY,
+            ACTIVITIES = TBL_ACTIVITY,
+            ACTIVITY = TBL_ACTIVITY,
+            OPPORTUNITIES = TBL_OPPORTUNITY,
+            OPPORTUNITY = TBL_OPPORTUNITY,
+            Opportunities = TBL_OPPORTUNITY,
+            Custom = TBL_CUSTOM
         }
 
         /// <summary>

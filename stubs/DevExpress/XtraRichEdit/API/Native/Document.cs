@@ -29,25 +29,82 @@ namespace DevExpress.XtraRichEdit.API.Native
             get
             {
                 var list = new ParagraphCollection();
-                string text = box.Text ?? string.Empty;
-                int start = 0;
-                for (int i = 0; ; i++)
-                {
-                    int end = text.IndexOf('\n', start);
-                    if (end < 0)
-                    {
-                        list.Add(new Paragraph(this, i, start, text.Length - start));
-                        break;
-                    }
-                    list.Add(new Paragraph(this, i, start, end - start));
-                    start = end + 1;
-                }
+                int count = ParagraphRanges().Count;
+                for (int i = 0; i < count; i++) list.Add(new Paragraph(this, i));
                 return list;
             }
         }
 
-        /// <summary>Where the caret stands.</summary>
-        public DocumentPosition CaretPosition { get { return new DocumentPosition(box.SelectionStart); } }
+        /// <summary>The range of each paragraph of the current text; a paragraph's range takes its line break.</summary>
+        internal System.Collections.Generic.List<DocumentRange> ParagraphRanges()
+        {
+            var list = new System.Collections.Generic.List<DocumentRange>();
+            string text = box.Text ?? string.Empty;
+            int start = 0;
+            while (true)
+            {
+                int end = text.IndexOf('\n', start);
+                if (end < 0)
+                {
+                    list.Add(new DocumentRange(start, text.Length - start));
+                    return list;
+                }
+                list.Add(new DocumentRange(start, end + 1 - start));
+                start = end + 1;
+            }
+        }
+
+        /// <summary>Where the caret stands; setting it moves the caret there.</summary>
+        public DocumentPosition CaretPosition
+        {
+            get { return new DocumentPosition(box.SelectionStart); }
+            set { box.Select(value.Offset, 0); }
+        }
+
+        /// <summary>The selected text's range (the caret's place when nothing is selected).</summary>
+        public DocumentRange Selection
+        {
+            get
+            {
+                int start = System.Math.Min(box.SelectionStart, box.TextLength);
+                return new DocumentRange(start, System.Math.Min(box.SelectionLength, box.TextLength - start));
+            }
+        }
+
+        /// <summary>A range of that many characters from the position.</summary>
+        public DocumentRange CreateRange(DocumentPosition start, int length) { return new DocumentRange(start.Offset, length); }
+
+        /// <summary>The text of the range.</summary>
+        public string GetText(DocumentRange range)
+        {
+            string text = box.Text ?? string.Empty;
+            int start = System.Math.Min(range.Start.Offset, text.Length);
+            return text.Substring(start, System.Math.Min(range.Length, text.Length - start));
+        }
+
+        /// <summary>Inserts the text at the position; returns the inserted text's range. The selection keeps its text.</summary>
+        public DocumentRange InsertText(DocumentPosition position, string text)
+        {
+            text = text ?? string.Empty;
+            int selStart = box.SelectionStart, selLength = box.SelectionLength;
+            box.Select(position.Offset, 0);
+            box.SelectedText = text;
+            if (position.Offset <= selStart) selStart += text.Length;
+            else if (position.Offset < selStart + selLength) selLength += text.Length;
+            box.Select(selStart, selLength);
+            return new DocumentRange(position.Offset, text.Length);
+        }
+
+        /// <summary>Removes the range's text. The selection keeps what is left of its text.</summary>
+        public void Delete(DocumentRange range)
+        {
+            int selStart = box.SelectionStart, selEnd = box.SelectionStart + box.SelectionLength;
+            int start = range.Start.Offset, end = range.Start.Offset + range.Length;
+            box.Select(start, range.Length);
+            box.SelectedText = string.Empty;
+            System.Func<int, int> shift = p => p <= start ? p : p >= end ? p - range.Length : start;
+            box.Select(shift(selStart), shift(selEnd) - shift(selStart));
+        }
 
         public bool IsUpdateLocked { get { return updates > 0; } }
         public void BeginUpdate() { updates++; }

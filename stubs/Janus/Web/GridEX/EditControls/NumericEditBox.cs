@@ -6,6 +6,9 @@ namespace Janus.Web.GridEX.EditControls
         /// <summary>The kind of number the box holds.</summary>
         public Janus.Web.GridEX.NumericEditValueType ValueType { get; set; }
 
+        /// <summary>How the number is formatted (kept as set).</summary>
+        public Janus.Web.GridEX.NumericEditFormatMask FormatMask { get; set; }
+
         /// <summary>The control's inline CSS style entries (name to value), as a web control's Style.</summary>
         public System.Collections.Specialized.StringDictionary Style { get; } = new System.Collections.Specialized.StringDictionary();
     }

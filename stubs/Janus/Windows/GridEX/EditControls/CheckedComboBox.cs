@@ -12,6 +12,18 @@ namespace Janus.Windows.GridEX.EditControls
         /// <summary>The border drawn round the box, as set.</summary>
         public Janus.Windows.GridEX.BorderStyle BorderStyle { get; set; }
 
+        /// <summary>The box's style, as set; DropDownList makes the text picked only.</summary>
+        public Janus.Windows.GridEX.ComboStyle ComboStyle
+        {
+            get { return comboStyle; }
+            set
+            {
+                comboStyle = value;
+                DropDownStyle = value == Janus.Windows.GridEX.ComboStyle.DropDownList ? System.Windows.Forms.ComboBoxStyle.DropDownList : System.Windows.Forms.ComboBoxStyle.DropDown;
+            }
+        }
+        private Janus.Windows.GridEX.ComboStyle comboStyle = Janus.Windows.GridEX.ComboStyle.Combo;
+
         /// <summary>The data member the checked values are read from.</summary>
         public string ValuesDataMember { get; set; }
     }

@@ -259,7 +259,7 @@ namespace Janus.Windows.Ribbon.Design
             ribbon.ArrangeItems();
             if (ribbon.controlBoxBounds.Contains(point))
                 return HitControlBox;
-            if (point.Y < Ribbon.TabStripHeight)
+            if (point.Y < ribbon.TabStripHeight)
             {
                 RibbonTab tab = ribbon.GetTabAt(point);
                 if (tab is BackstageMenu)
@@ -518,7 +518,7 @@ namespace Janus.Windows.Ribbon.Design
             ribbon.ArrangeItems();
             if (ribbon.backstageBarBounds.Contains(point))
                 return ribbon.GetCommandAt(point) != null ? 3 : 2;
-            if (point.Y >= Ribbon.TabStripHeight && ribbon.ClientRectangle.Contains(point))
+            if (point.Y >= ribbon.TabStripHeight && ribbon.ClientRectangle.Contains(point))
                 return 1;
             return 0;
         }

@@ -7,6 +7,7 @@ namespace Janus.Windows.UI.Dock
         Page,
         Pixel,
         Automatic,
-        Both
+        Both,
+        Auto
     }
 }

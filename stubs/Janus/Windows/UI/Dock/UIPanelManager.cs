@@ -146,6 +146,9 @@ namespace Janus.Windows.UI.Dock
         public System.Drawing.Color BackColorAutoHideStrip { get; set; }
         public System.Drawing.Color BackColorGradientAutoHideStrip { get; set; }
         public System.Drawing.Color BackColorGradientSplitter { get; set; }
+        /// <summary>The colours of the bars that resize docked panels.</summary>
+        public System.Drawing.Color BackColorResizeBar { get; set; }
+        public System.Drawing.Color BackColorGradientResizeBar { get; set; }
         public bool UseCompatibleTextRendering { get; set; }
 
         private readonly Janus.Windows.UI.FormatStyle tabStripFormatStyle = new Janus.Windows.UI.FormatStyle();

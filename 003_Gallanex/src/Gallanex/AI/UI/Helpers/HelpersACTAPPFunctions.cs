@@ -174,7 +174,7 @@ namespace Gallanex.AI.UI.helpers
         /// Replaces any existing item with the same URN, so calling this again does not create a
         /// duplicate.
         /// </summary>
-        public static void AddSubMenuItem(string urn, string menuText, CommandHandler handler, ActApplication actApplication, int position, bool hasSeparator, Icon icon)
+        public static void AddSubMenuItem(string urn, string menuText, CommandHandler handler, ActApplication actApplication, int position, bool hasSeparator = false, Icon icon = null)
         {
             CommandBar menuCommandBar = actApplication.Explorer.CommandBarCollection["Connected Menus"];
             if (menuCommandBar == null) return;
@@ -263,7 +263,7 @@ namespace Gallanex.AI.UI.helpers
         /// Any existing item with the same URN is removed first. Position 0 appends to the parent's
         /// sub-items; any other value inserts at that index.
         /// </summary>
-        public static void AddMenuItem(string urn, string menuText, CommandHandler handler, ActApplication actApplication, int position, bool hasSeparator, Icon icon)
+        public static void AddMenuItem(string urn, string menuText, CommandHandler handler, ActApplication actApplication, int position = 0, bool hasSeparator = false, Icon icon = null)
         {
             CommandBar menuCommandBar = actApplication.Explorer.CommandBarCollection["Connected Menus"];
             if (menuCommandBar == null) return;
@@ -396,7 +396,7 @@ namespace Gallanex.AI.UI.helpers
         /// Default display style is 1, cast to CommandBarControl.ItemDisplayStyle, and the button
         /// is appended at the end.
         /// </summary>
-        public static void AddToolBarItem(string toolBarName, string urn, string menuText, string toolTipText, Image bitmap16, Image bitmap32, ActApplication hostApplication, bool removeFirstIfExists)
+        public static void AddToolBarItem(string toolBarName, string urn, string menuText, string toolTipText, Image bitmap16, Image bitmap32, ActApplication hostApplication, bool removeFirstIfExists = false)
         {
             AddToolBarItem(toolBarName, urn, menuText, toolTipText, bitmap16, bitmap32, hostApplication, removeFirstIfExists, 1);
         }

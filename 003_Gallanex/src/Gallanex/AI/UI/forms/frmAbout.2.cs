@@ -18,7 +18,6 @@ using Newtonsoft.Json;
 using DevExpress.XtraEditors;
 using DevExpress.XtraRichEdit;
 using DevExpress.XtraGrid.Views.Grid;
-using EnumUIHelper = global::EnumUIHelper;
 
 namespace Gallanex.AI.UI.forms
 {

@@ -1,0 +1,95 @@
+// Stands in for DevExpress.XtraPrinting.Preview.PrintRibbonControllerResources (outside code that can't be had): the print-preview ribbon images; blank placeholders (16x16, Large ones 32x32)
+namespace DevExpress.XtraPrinting.Preview
+{
+    public static class PrintRibbonControllerResources
+    {
+        private static System.Drawing.Image Blank(int size) { return new System.Drawing.Bitmap(size, size); }
+
+        public static System.Drawing.Image RibbonPrintPreview_ClosePreview { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ClosePreviewLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_DocumentMap { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_DocumentMapLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_EditPageHF { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_EditPageHFLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportCsv { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportCsvLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportFile { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportGraphic { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportGraphicLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportHtm { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportHtmLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportMht { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportMhtLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportPdf { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportPdfLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportRtf { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportRtfLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportTxt { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportTxtLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportXls { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportXlsLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportXlsx { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ExportXlsxLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_FillBackground { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_FillBackgroundLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Find { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_FindLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_HandTool { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_Magnifier { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_MultiplePages { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_MultiplePagesLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Open { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_OpenLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_PageMargins { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PageMarginsLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_PageOrientation { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PageOrientationLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_PageSetupDialog { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PaperSize { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PaperSizeLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Parameters1 { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_Pointer { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_Print { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PrintDirect { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_PrintDirectLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_PrintLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_PrintPreviewLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Save { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SaveLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Scale { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ScaleLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendCsv { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendCsvLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendGraphic { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendGraphicLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendMht { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendMhtLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendPdf { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendPdfLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendRtf { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendRtfLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendTxt { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendTxtLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendXls { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendXlsLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendXlsx { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_SendXlsxLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowFirstPage { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowFirstPageLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowLastPage { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowLastPageLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowNextPage { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowNextPageLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowPrevPage { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ShowPrevPageLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Watermark { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_WatermarkLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_Zoom { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ZoomIn { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ZoomInLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ZoomLarge { get { return Blank(32); } }
+        public static System.Drawing.Image RibbonPrintPreview_ZoomOut { get { return Blank(16); } }
+        public static System.Drawing.Image RibbonPrintPreview_ZoomOutLarge { get { return Blank(32); } }
+        public static System.Drawing.Image run_Report_Green { get { return Blank(16); } }
+    }
+}
