@@ -13,7 +13,7 @@ Public Class MathTests
 
     <Fact>
     Public Sub AFormulaOverTheCurrentContactIsEvaluated()
-        Dim Bin As String = Path.Combine(Environment.GetEnvironmentVariable("BUILD_ROOT"), "bin")
+        Dim Bin As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "bin"))
         Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), Data)
         Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
