@@ -405,7 +405,9 @@ public static class Enumerators
         EventMode = Event,
         ToolbarMode = Toolbar,
         /// <summary>The settings window's name for an action's button (a new value; it makes a plain button).</summary>
-        ActionDesign = 5
+        ActionDesign = 5,
+        /// <summary>An event of the designer overlay's bottom (timed) strip (a new value).</summary>
+        Timed = 6
     }
 
     public enum AiMode
@@ -602,7 +604,16 @@ public static class Enumerators
         NE,
         NW,
         SE,
-        SW
+        SW,
+        // The names the designer's resize controller gives the same handles.
+        Top = N,
+        Bottom = S,
+        Right = E,
+        Left = W,
+        TopRight = NE,
+        TopLeft = NW,
+        BottomRight = SE,
+        BottomLeft = SW
     }
 
     public enum RunCriteriaMode

@@ -7,3 +7,5 @@ global using LayoutDesigner = Act.UI.LayoutDesigner;
 global using Objects = Gallanex.Common.Classes.Objects;
 // 003's AssemblyInfo (global namespace) names the plug-in class unqualified.
 global using AIAU = Gallanex.AI.UI.AIAU;
+// 003's ImpactDesigner (global namespace) names the designer's toolbar window unqualified.
+global using DesignerToolbarForm = Gallanex.AI.UI.DesignerToolbarForm;

@@ -18,7 +18,7 @@ public static class ColorExtensions
     }
 
     // Adjusts bitmap brightness
-    public static Bitmap AdjustBitmapBrightness(Bitmap source, float amount)
+    public static Bitmap AdjustBitmapBrightness(this Bitmap source, float amount)
     {
         var dest = new Bitmap(source.Width, source.Height);
 

@@ -295,12 +295,11 @@ Public Class frmSubEntityItemEditSmartNotes
 
         Try
             ' Zero counts as no colour, so the default yellow is written into the record here.
-            ' Win32 colours pack as 0x00BBGGRR, so (255, 254, 145) is stored as 9567999. A note
-            ' saved as pure black also reads as 0 and reopens yellow.
+            ' Colours are stored as ARGB integers, as the plug-in and SmartNotes write them.
             If CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).GetValue(SubEntityItem) = 0 Then
-                CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).SetValue(SubEntityItem, System.Drawing.ColorTranslator.ToWin32(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(254, Byte), Integer), CType(CType(145, Byte), Integer))))
+                CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).SetValue(SubEntityItem, System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(254, Byte), Integer), CType(CType(145, Byte), Integer)).ToArgb)
             End If
-            Dim SelColor As System.Drawing.Color = System.Drawing.ColorTranslator.FromWin32(CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).GetValue(SubEntityItem))
+            Dim SelColor As System.Drawing.Color = System.Drawing.Color.FromArgb(CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).GetValue(SubEntityItem))
             SetNoteColor(SelColor)
             chkPrivate.Checked = CType(CustomSubEntity.GetFieldDescriptorByANYString("Private", Me.EntityManager).GetValue(SubEntityItem), Boolean)
             NoteRTF = CustomSubEntity.GetFieldDescriptorByANYString("Note", Me.EntityManager).GetValue(SubEntityItem)
@@ -490,8 +489,7 @@ Public Class frmSubEntityItemEditSmartNotes
                 Return False
             End If
             If SubEntityItem IsNot Nothing Then
-                ' ToWin32 carries no alpha, so the stored colour is always opaque.
-                CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).SetValue(SubEntityItem, System.Drawing.ColorTranslator.ToWin32(ColorPickEdit1.Color))
+                CustomSubEntity.GetFieldDescriptorByANYString("NoteColor1", Me.EntityManager).SetValue(SubEntityItem, ColorPickEdit1.Color.ToArgb)
                 CustomSubEntity.GetFieldDescriptorByANYString("Private", Me.EntityManager).SetValue(SubEntityItem, chkPrivate.Checked)
                 CustomSubEntity.GetFieldDescriptorByANYString("Note", Me.EntityManager).SetValue(SubEntityItem, NoteRTF)
                 ' Docked notes keep their last floating position and size in the record.

@@ -42,16 +42,16 @@ Partial Public Class frmDialogPrintEntityDS
 
             'Get the current users role
             If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Administrator Then
-                CurrentUserSecurityRole = SecurityRoles.Admin
+                CurrentUserSecurityRole = SecurityRoles.Administrator
             ElseIf HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Browse Then
-                CurrentUserSecurityRole = SecurityRoles.Browse
+                CurrentUserSecurityRole = SecurityRoles.AllUsers
             ElseIf HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Manager Then
                 CurrentUserSecurityRole = SecurityRoles.Manager
             ElseIf HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Standard Then
                 CurrentUserSecurityRole = SecurityRoles.Standard
             Else
                 '...just in case this function is called off the startup screen
-                CurrentUserSecurityRole = SecurityRoles.Admin
+                CurrentUserSecurityRole = SecurityRoles.Administrator
             End If
 
             If Not System.IO.File.Exists(TemplateNameAndPath) Then
@@ -198,6 +198,11 @@ Partial Public Class frmDialogPrintEntityDS
             AddHandler usrListDataTables.UpdateReport, RefreshReport
         End If
 
+    End Sub
+
+    ''' <summary>The report filter pane takes the height its filter panel needs.</summary>
+    Private Sub pnlReportFilterHeight(sender As Object, e As EventArgs)
+        pnlReportFilter.Height = CType(sender, Control).Bottom + pnlReportFilter.Padding.Vertical
     End Sub
 #End Region
 

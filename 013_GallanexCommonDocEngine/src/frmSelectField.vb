@@ -156,15 +156,15 @@ Public Class frmSelectField
             lstFields.DataSource = Nothing
 
             If sEntityname IsNot Nothing Then
-                Dim ced As CustomEntityDescriptor
+                Dim ced As CustomEntities.CustomEntityDescriptor
                 ced = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sEntityname)
                 If ced IsNot Nothing Then
 
-                    Dim cesm As CustomSubEntityManager(Of CustomSubEntityGallanex)
+                    Dim cesm As CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)
                     cesm = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(ced)
                     If cesm IsNot Nothing Then
 
-                        For Each Item As CustomEntityFieldDescriptor In cesm.GetCustomEntityFieldDescriptors
+                        For Each Item As CustomEntities.CustomEntityFieldDescriptor In cesm.GetCustomEntityFieldDescriptors
                             lstFields.Items.Add(Item.DisplayName)
                         Next
 

@@ -28,6 +28,9 @@ Public Class Data
     End Enum
 
     Enum SecurityRoles
+        ' The report wizard's default: it ranks below AllUsers, so every user may run the report; being
+        ' negative, it lists last where all roles are offered, so their first stays AllUsers.
+        ActOnlyWriteWhenModifySecurity = -1
         AllUsers = 1
         Restricted = 2
         Standard = 3

@@ -186,16 +186,16 @@ Partial Public Class usrViewGeneric
                     ' oDSEntitySubItems as Nothing.
                     Select Case HostTableName
 
-                        Case ACTTableName.ContactInfo
+                        Case ACTTableName.ContactInfo, ACTTableName.Contact
                             oDSEntitySubItems = GetCustomTableDataSet()
 
-                        Case ACTTableName.OpportunityInfo
+                        Case ACTTableName.OpportunityInfo, ACTTableName.Opportunity
                             oDSEntitySubItems = GetCustomTableDataSet()
 
-                        Case ACTTableName.CompanyInfo
+                        Case ACTTableName.CompanyInfo, ACTTableName.Company
                             oDSEntitySubItems = GetCustomTableDataSet()
 
-                        Case ACTTableName.GroupInfo
+                        Case ACTTableName.GroupInfo, ACTTableName.Group
                             oDSEntitySubItems = GetCustomTableDataSet()
 
                         Case ACTTableName.DocumnetInfo
@@ -316,7 +316,7 @@ Partial Public Class usrViewGeneric
 
         Try
             Select Case HostTableName
-                Case ACTTableName.ContactInfo
+                Case ACTTableName.ContactInfo, ACTTableName.Contact
                     ' UAT 274 - 05 Sep 2013
                     If Not HostApplication.ApplicationState.CurrentContactList Is Nothing Then
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, HostApplication.ApplicationState.CurrentContactList.Count)
@@ -324,21 +324,21 @@ Partial Public Class usrViewGeneric
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.usrGridExGeneric.GridEX.RecordCount)
                     End If
 
-                Case ACTTableName.CompanyInfo
+                Case ACTTableName.CompanyInfo, ACTTableName.Company
                     If Not HostApplication.ApplicationState.CurrentCompanyList Is Nothing Then
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, HostApplication.ApplicationState.CurrentCompanyList.Count)
                     Else
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.usrGridExGeneric.GridEX.RecordCount)
                     End If
 
-                Case ACTTableName.GroupInfo
+                Case ACTTableName.GroupInfo, ACTTableName.Group
                     If Not HostApplication.ApplicationState.CurrentGroupList Is Nothing Then
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, HostApplication.ApplicationState.CurrentGroupList.Count)
                     Else
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.usrGridExGeneric.GridEX.RecordCount)
                     End If
 
-                Case ACTTableName.OpportunityInfo
+                Case ACTTableName.OpportunityInfo, ACTTableName.Opportunity
                     If Not HostApplication.ApplicationState.CurrentOpportunities Is Nothing Then
                         FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, HostApplication.ApplicationState.CurrentOpportunities.Count)
                     Else

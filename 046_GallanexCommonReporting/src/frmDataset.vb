@@ -132,7 +132,7 @@ Public Class frmDataset
             Else
                 ' Stepped reports nest the table under whatever node is selected, to any depth,
                 ' with no duplicate check.
-                If Report.ReportType = ReportType.Stepped1toMany Then
+                If Report.ReportType = ExportOptions.ReportType.Stepped1toMany Then
                     vpNodeSelected.Nodes.Add(vpNodeChild)
                     vpNodeChild.EnsureVisible()
                     lstChildrenSelected.SelectedNode = vpNodeChild

@@ -26,7 +26,18 @@ Partial Public Class frmImpactReportDesigner
     Dim CurrentMyRecordTable As DataTable
     Dim CurrentSecurityRole As Gallanex.Common.Reporting.Data.SecurityRoles
 
-    Dim aryfrmReportDesigner As ArrayList
+    Dim aryfrmReportDesigner As New ArrayList
+
+    Private SessionType As GallanexEnumorators.SessionType
+    Private MessageBoxTitle As String = "Impact Report Designer"
+    Private skinGalleryHelper As Gallanex.Common.Reporting.Ribbon.SkinGalleryHelper
+    ' The splash window shown while the form is built, and again as the About window.
+    Private frmsplash As New SplashScreen1
+    ' The default report templates, offered on the first opening of a database; the download takes the same file from the template site.
+    Private MasterZipFileName As String = Application.StartupPath() + "\Gallanex Computing\ReportsX\ReportsXMasters.ZIP"
+    Private DownloadZipFileName As String = "ReportsXMasters.ZIP"
+    ' True until the first grid load after a logon applies the stored group expand flags.
+    Private FirstLoadingLayout As Boolean = True
 
 #End Region
 
@@ -104,7 +115,7 @@ Partial Public Class frmImpactReportDesigner
         Try
             ' ACT! MODE ONLY
             If IsLoggedOn Then
-                CurrentMyRecordTable = Gallanex.Common.Reporting.Data.GetMyRecordAsDataAble(CurrentConnectionString)
+                CurrentMyRecordTable = Gallanex.Common.Reporting.Data.GetMyRecordAsDataAble(CurrentConnectionString, CurrentDatabase)
 
                 ' GET USER COUNT
                 Using Con As New OleDb.OleDbConnection(CurrentConnectionString)
@@ -116,9 +127,9 @@ Partial Public Class frmImpactReportDesigner
                 End Using
 
                 If CurrentUserCount = 1 Then
-                    CurrentSecurityRole = Gallanex.Common.Reporting.Data.SecurityRoles.Admin
+                    CurrentSecurityRole = Gallanex.Common.Reporting.Data.SecurityRoles.Administrator
                 Else
-                    CurrentSecurityRole = Gallanex.Common.Reporting.Data.GetMyRecordRole(CurrentConnectionString)
+                    CurrentSecurityRole = Gallanex.Common.Reporting.Data.GetMyRecordRole(CurrentConnectionString, CurrentDatabase)
                 End If
 
             End If

@@ -182,7 +182,7 @@ Partial Public Class frmImpactReportDesigner
                     End If
 
                     If Not Me.ProductMode = GallanexEnumorators.ProductMode.Normal_Upgraded Then
-                        Me.ProductMode = webRegistration.GetRegistrationMode(Nothing)
+                        Me.ProductMode = webRegistration.GetRegistrationMode(Nothing, True)
                     End If
 
                     ' A mode value of -2 is treated as Trial.
@@ -254,7 +254,7 @@ Partial Public Class frmImpactReportDesigner
 
             ' The layout has to be loaded to read the report's security role. Roles compare
             ' numerically, and a report whose role is above the user's is refused.
-            Dim ReportRole As DataEnumerators.SecurityRoles = rp.SecurityRole
+            Dim ReportRole As Data.SecurityRoles = rp.SecurityRole
 
             If ReportRole > CurrentSecurityRole Then
                 MessageBox.Show("You can not delete this report." & vbCr & vbCr & "You need a higher security level.", Me.MessageBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -288,7 +288,7 @@ Partial Public Class frmImpactReportDesigner
 
             rp.CurrentDatabase = Me.CurrentDatabase
 
-            Dim ReportRole As DataEnumerators.SecurityRoles = rp.SecurityRole
+            Dim ReportRole As Data.SecurityRoles = rp.SecurityRole
 
             ' The same role check as delete applies, so a user cannot copy a report they could not
             ' delete.
@@ -335,9 +335,9 @@ Partial Public Class frmImpactReportDesigner
                 ' "SELECT <fields> FROM [Contact]".
                 ReportSql = "SELECT " & Gallanex.Common.Reporting.Data.getAllFieldsForTable(rp.TableName, CurrentConnectionString) & " FROM [" & rp.TableName & "]"
 
-                ' Table reports are always created with the Normal security role. The current user
+                ' Table reports are always created with the AllUsers security role. The current user
                 ' is recorded as author.
-                Gallanex.Common.Reporting.Report.CreateReport(CurrentConnectionString, Gallanex.Common.Reporting.ReportType.Table, rp.TableName, ReportSql, Me.CurrentDatabase, ReportNamePath, String.Empty, Me.CurrentUserName, Gallanex.Common.Reporting.Data.SecurityRoles.Normal, rp.TableName, True)
+                Gallanex.Common.Reporting.Report.CreateReport(CurrentConnectionString, Gallanex.Common.Reporting.ReportType.Table, rp.TableName, ReportSql, Me.CurrentDatabase, ReportNamePath, String.Empty, Me.CurrentUserName, Gallanex.Common.Reporting.Data.SecurityRoles.AllUsers, rp.TableName, True)
                 CloseRepxFile(ReportNamePath)
                 RefreshReportsGrid(False)
                 ' The designer is opened only if CreateReport actually wrote the file.

@@ -216,15 +216,16 @@ Partial Public Class frmWizard
                 Custom2 = String.Empty
 
                 ' Each node adds one record: delimiterTable goes only between records, never in
-                ' front of the first, and the fifteen values inside a record are joined by
-                ' delimiterProperty in a fixed order. That order is positional, so moving, adding
-                ' or dropping a value shifts the meaning of every later slot for anything that
+                ' front of the first, and the sixteen values inside a record are joined by
+                ' delimiterProperty in the order TableInfoClass reads them (the tenth, the parent
+                ' filter's index, is its RelationParentFilter). That order is positional, so moving,
+                ' adding or dropping a value shifts the meaning of every later slot for anything that
                 ' splits this string.
                 getTableInformationDoubleDoubleDouble += IIf(getTableInformationDoubleDoubleDouble = String.Empty, String.Empty, Gallanex.Common.Reporting.TableInfoClass.delimiterTable) & objectname & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & objecttype & _
                       Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & Custom1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & objecttext & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
                       ImmediateParentdescription & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & objecttextdescription & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
                       parentfield1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & parentfields2 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
-                      Cascade2 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & FilteredFields1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
+                      Cascade2 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & getParentFilter(rowindex) & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & FilteredFields1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
                       Grouping1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & Sorting1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
                       Visible1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & Formula1 & Gallanex.Common.Reporting.TableInfoClass.delimiterProperty & _
                       LineageTextDescriptive1

@@ -3,6 +3,7 @@ Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.Utilities
 Imports Janus.Windows.EditControls
 Imports Gallanex.Common.Utilities.Objects
+Imports ObjectNamed = Gallanex.Common.Utilities.Objects.ObjectNamed
 
 Partial Public Class frmWizard
     Inherits System.Windows.Forms.Form

@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 Imports Gallanex.Common.Utilities.Objects
+Imports ObjectNamed = Gallanex.Common.Utilities.Objects.ObjectNamed
 Imports Gallanex.Common
 Imports Gallanex.Common.Utilities
 Imports System.Drawing.Printing
-Imports System.Data.IDbCommand
 Imports Gallanex.Common.ReportFonts
 
 Imports DevExpress.XtraPrinting

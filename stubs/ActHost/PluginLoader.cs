@@ -21,12 +21,13 @@ namespace ActHost
             return plugins;
         }
 
-        /// <summary>The plug-ins of every assembly (.dll) in a folder; an assembly that fails to load is reported and skipped.</summary>
+        /// <summary>The plug-ins of every assembly (.dll) in a folder but the dependent DLLs its setup file lists; an assembly that fails to load is reported and skipped.</summary>
         public static List<Act.UI.IPlugin> LoadFolder(string folder, TextWriter log)
         {
             List<Act.UI.IPlugin> plugins = new List<Act.UI.IPlugin>();
             foreach (string file in Directory.GetFiles(folder, "*.dll"))
             {
+                if (Act.UI.PluginManager.IsDependentDll(file)) { log.WriteLine("dependent DLL, not loaded: " + Path.GetFileName(file)); continue; }
                 try
                 {
                     List<Act.UI.IPlugin> found = CreatePlugins(Assembly.LoadFrom(file));

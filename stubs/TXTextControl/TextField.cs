@@ -13,5 +13,9 @@ namespace TXTextControl
         public bool ShowActivated { get; set; }
         public bool DoubledInputPosition { get; set; }
         public bool DoubleClickEvent { get; set; }
+
+        /// <summary>Where the field's text sits in its control's text (set while it is in a TextFieldCollection).</summary>
+        internal int Start { get; set; }
+        internal int Length { get; set; }
     }
 }

@@ -33,13 +33,14 @@ Public Class ColorRulesTests
         Dim Framework As Act.Framework.ActFramework = LogOn()
         Dim Rules As DataTable = RulesTable()
         Gallanex.Common.Classes.ColorRules.AddDefaultRules.ContactTable(Rules, Framework)
-        Assert.Equal(0, Rules.Rows.Count)
-
-        Dim Contact As Act.Framework.Contacts.Contact = Framework.Contacts.GetMyRecord()
-        Contact.Fields("TBL_CONTACT.BUSINESS_CITY", True) = "Springfield"
-        Contact.Update()
-        Gallanex.Common.Classes.ColorRules.AddDefaultRules.ContactTable(Rules, Framework)
         Assert.Equal("City = New York", Assert.Single(Rules.Rows.Cast(Of DataRow)())("Key"))
+
+        Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+        Framework.Fields.Delete(New Act.Framework.Database.FieldDescriptor("BUSINESS_CITY", "City", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.Character))
+        Framework.Database.UnlockDatabase()
+        Rules.Clear()
+        Gallanex.Common.Classes.ColorRules.AddDefaultRules.ContactTable(Rules, Framework)
+        Assert.Equal(0, Rules.Rows.Count)
     End Sub
 
 End Class

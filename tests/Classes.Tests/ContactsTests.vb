@@ -24,15 +24,15 @@ Public Class ContactsTests
 
         Dim Saved As Act.Framework.Contacts.Contact = Framework.Contacts.GetContactsByID(Nothing, {NewContact.ID})(0)
         Assert.Equal("Robin Hale", Contacts.GetContactFieldDescriptorByANY("TBL_CONTACT.FULLNAME", Framework).GetValue(Saved))
-        Assert.Equal("robin@example.net", Contacts.GetContactFieldDescriptorByANY("Email", Framework).GetValue(Saved))
+        Assert.Equal("robin@example.net", Contacts.GetContactFieldDescriptorByANY("BUSINESS_EMAIL", Framework).GetValue(Saved))
     End Sub
 
     ''' <summary>"Contact " and "TBL_CONTACT." are cut in any case before the alias is looked for.</summary>
     <Fact>
     Sub PrefixesAreCutBeforeTheAliasLookup()
         Dim Framework As Act.Framework.ActFramework = LogOn()
-        Assert.Equal("Phone", Contacts.GetContactFieldDescriptorByANY("contact Business Phone", Framework).ColumnName)
-        Assert.Equal("Phone", Contacts.GetContactFieldDescriptorByANY("tbl_contact.Business Phone", Framework).ColumnName)
+        Assert.Equal("BUSINESS_PHONE", Contacts.GetContactFieldDescriptorByANY("contact Business Phone", Framework).ColumnName)
+        Assert.Equal("BUSINESS_PHONE", Contacts.GetContactFieldDescriptorByANY("tbl_contact.Business Phone", Framework).ColumnName)
         Assert.Null(Contacts.GetContactFieldDescriptorByANY("Contact No Such Field", Framework))
     End Sub
 
@@ -44,7 +44,7 @@ Public Class ContactsTests
         Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("PhoneNote", "Business Phone", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.Character))
         Framework.Database.UnlockDatabase()
 
-        Assert.Equal("Phone", Contacts.GetContactFieldDescriptorByANY("Business Phone", Framework).ColumnName)
+        Assert.Equal("BUSINESS_PHONE", Contacts.GetContactFieldDescriptorByANY("Business Phone", Framework).ColumnName)
         Assert.Equal("PhoneNote", Contacts.GetContactFieldDescriptorByDisplayName(Framework, "Business Phone").ColumnName)
     End Sub
 

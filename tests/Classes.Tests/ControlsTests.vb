@@ -185,21 +185,10 @@ Public Class ControlsTests
         Using App As New Act.UI.ActApplication
             App.Show()
             App.Logon(Data, "Alex Reed", "")
-            ' The list searches ACT!'s business e-mail column, which the sample data lacks: it is defined and filled here.
-            Dim Framework As Act.Framework.ActFramework = App.ActFramework
-            Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
-            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("BUSINESS_EMAIL", "Business E-mail", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.Email))
-            Framework.Database.UnlockDatabase()
-            Dim Business As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("BUSINESS_EMAIL", Framework)
-            Dim Email As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Email", Framework)
-            For Each Contact As Act.Framework.Contacts.Contact In Framework.Contacts.GetContacts(Nothing)
-                Business.SetValue(Contact, Email.GetValue(Contact))
-                Contact.Update()
-            Next
             App.UIContactManager.ShowDetailView()
             Using List As New Gallanex.Common.Components.ContactByType
                 List.TableName = ACTData.ACTTableName.Contact
-                List.FieldName = "Email"
+                List.FieldName = "BUSINESS_EMAIL"
                 App.ApplicationState.CurrentContact = App.ActFramework.Contacts.GetContactsByID(Nothing, {New Guid("00000000-0000-0000-0002-000000000003")})(0)
 
                 Dim Grid As DataGridView = List.Controls.OfType(Of DataGridView)().Single()

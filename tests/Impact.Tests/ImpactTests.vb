@@ -106,7 +106,7 @@ Public Class ImpactTests
             Host.Pump(300)
             Dim Menu As ContextMenuStrip = CType(Member(Bar, "UiContextMenuLookups"), ContextMenuStrip)
             Host.OnWindows("System.Windows.Forms.Form", New Action(Of Form)(Sub(F)
-                                                                               CType(Host.Find(F, "cboField"), ComboBox).SelectedItem = "City"
+                                                                               CType(Host.Find(F, "cboField"), ComboBox).SelectedItem = "BUSINESS_CITY"
                                                                                Host.Find(F, "txtValue").Text = "o"
                                                                                CType(Host.Find(F, "btnOK"), Button).PerformClick()
                                                                            End Sub))

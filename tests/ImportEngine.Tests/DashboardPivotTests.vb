@@ -41,7 +41,7 @@ Public Class DashboardPivotTests
             Dim Fields As PivotGridFieldCollection = Pivot(Panel).Fields
             Assert.Equal(Data.Tables(0).Columns.Count, Fields.Count)
             Assert.Equal(PivotArea.RowArea, Fields("Record Manager").Area)
-            Assert.Equal(PivotArea.ColumnArea, Fields("City").Area)
+            Assert.Equal(PivotArea.ColumnArea, Fields("BUSINESS_CITY").Area)
         End Using
         Assert.True(File.Exists(Layout))
         Using F As New Form
@@ -57,7 +57,7 @@ Public Class DashboardPivotTests
     Public Sub DesignKeepsTheAreaOfFieldsFromTheLayout()
         Dim Layout As String = Path.Combine(Path.GetTempPath(), "pivot-" & Guid.NewGuid().ToString("N") & ".xml")
         Dim Saved As New PivotGridControl
-        Saved.Fields.Add("City", PivotArea.DataArea)
+        Saved.Fields.Add("BUSINESS_CITY", PivotArea.DataArea)
         Saved.SaveLayoutToXml(Layout, DevExpress.Utils.OptionsLayoutBase.FullLayout)
         Using F As New Form
             Dim Panel As New usrPivotTable(Nothing, Layout, SampleContacts())
@@ -65,8 +65,8 @@ Public Class DashboardPivotTests
             F.Show()
             Host.OnWindows("PivotGridEditorForm", DialogResult.OK)
             CType(Host.Find(Panel, "uiBtnPivotDesign"), Button).PerformClick()
-            Assert.Equal(PivotArea.DataArea, Pivot(Panel).Fields("City").Area)
-            Assert.Equal(1, Pivot(Panel).Fields.AsEnumerable().Count(Function(X) X.FieldName = "City"))
+            Assert.Equal(PivotArea.DataArea, Pivot(Panel).Fields("BUSINESS_CITY").Area)
+            Assert.Equal(1, Pivot(Panel).Fields.AsEnumerable().Count(Function(X) X.FieldName = "BUSINESS_CITY"))
         End Using
     End Sub
 

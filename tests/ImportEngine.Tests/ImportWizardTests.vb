@@ -65,10 +65,10 @@ Public Class ImportWizardTests
         Dim Saved As New DataSet
         Saved.ReadXml(Data)
         Dim Jo As DataRow = Saved.Tables("Contact").Select("FullName = 'Jo Banks'").Single()
-        Assert.Equal("555-0301", Jo("Phone"))
-        Assert.Equal("jo@example.net", Jo("Email"))
+        Assert.Equal("555-0301", Jo("BUSINESS_PHONE"))
+        Assert.Equal("jo@example.net", Jo("BUSINESS_EMAIL"))
         Dim Kim As DataRow = Saved.Tables("Contact").Select("FullName = 'Kim Lowe, Jr.'").Single()
-        Assert.Equal("555-0302", Kim("Phone"))
+        Assert.Equal("555-0302", Kim("BUSINESS_PHONE"))
         Assert.Equal(Before.Tables("Contact").Rows.Count + 2, Saved.Tables("Contact").Rows.Count)
         Assert.Equal(2, Saved.Tables("ORDERS").Rows.Count)
         Assert.Contains(Saved.Tables("ORDERS").Rows.Cast(Of DataRow), Function(R) CStr(R("ContactIDs")).Contains(CStr(Jo("ID"))))

@@ -63,12 +63,15 @@ Friend Module Host
     Function OnWindows(ByVal ParamArray Steps() As Object) As Timer
         Dim Queue As New Queue(Of Object)(Steps)
         Dim T As New Timer With {.Interval = 150}
+        Dim Waiting As Date = Now
         AddHandler T.Tick, Sub()
-                               If Queue.Count = 0 Then T.Stop() : Return
+                               ' Steps no window came for in 10 s are left, so that they don't act in a later test.
+                               If Queue.Count = 0 OrElse Now > Waiting.AddSeconds(10) Then T.Stop() : Return
                                Dim TypeName As String = CStr(Queue.Peek())
                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If F.Visible AndAlso F.GetType().FullName.Contains(TypeName) Then
                                        Queue.Dequeue()
+                                       Waiting = Now
                                        Dim Action As Object = Queue.Dequeue()
                                        If TypeOf Action Is DialogResult Then
                                            F.DialogResult = CType(Action, DialogResult)

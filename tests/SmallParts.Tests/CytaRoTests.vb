@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 Imports Word = Microsoft.Office.Interop.Word
 
@@ -24,6 +25,20 @@ Public Class CytaRoTests
         Assert.Equal(Word.WdFieldType.wdFieldDocVariable, Doc.Fields(1).Type)
         Assert.Equal("<TBL_OPPORTUNITY.Sales stage>", Doc.Fields(2).Result.Text)
         Assert.Equal("Stage:" & vbTab, App.Selection.Text)
+    End Sub
+
+    ''' <summary>053 CytaRo in Outlook: the attach-to-opportunity window finds the contact whose business e-mail sent the mail.</summary>
+    <Fact>
+    Public Sub AttachWindowFindsTheSendersContact()
+        Dim Framework As New Act.Framework.ActFramework
+        Framework.LogOn(Host.SampleCopy(), "Alex Reed", "")
+        Dim Mail As New Microsoft.Office.Interop.Outlook.MailItem With {.SenderEmailAddress = "lee@example.org"}
+        Using Window As New CytaRo.frmAttachToOpportunity(Framework, Mail)
+            Window.Show()
+            Host.Pump(300)
+            Assert.Equal("Lee Carter, Blue Harbor Foods", Host.Find(Window, "TextBox1").Text)
+            Assert.True(CType(Host.Find(Window, "radShowContact"), RadioButton).Enabled)
+        End Using
     End Sub
 
 End Class

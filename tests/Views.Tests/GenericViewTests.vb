@@ -49,4 +49,27 @@ Public Class GenericViewTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ContactViewBindsTheRowsOfItsContactLoader()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Using form As New Form
+                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+                Dim View As New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+                                               Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty)
+                form.Controls.Add(View)
+                form.Show()
+                View.RefreshList(True)
+
+                ' The list shows the table its contact loader returns (the loader reads the rows by SQL
+                ' through ACT!'s OLE DB provider, which Mono lacks, so the table stays empty here).
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
+                Assert.Equal("EntityItems", DirectCast(Grid.DataSource, DataTable).TableName)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class

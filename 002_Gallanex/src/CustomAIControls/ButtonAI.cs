@@ -51,6 +51,80 @@ namespace CustomAIControls
         public string IsRunScheduleFileName { get; set; }
         public int OrderID { get; set; }
 
+        /// <summary>The formula, function, results/override field and rule texts a layout entry keeps (ButtonLayoutInfo).</summary>
+        public string FormulaText { get; set; }
+        public string FunctionText { get; set; }
+        public string ResultsFieldText { get; set; }
+        public string OverrideFieldText { get; set; }
+        public string RuleCondition { get; set; }
+        public string RuleAction { get; set; }
+        public System.DateTime Create_Date { get; set; }
+        public System.DateTime Edit_Date { get; set; }
+
+        /// <summary>Set by the designer toolbar's templates; nothing reads it.</summary>
+        public bool ButtonEnabled { get; set; }
+
+        /// <summary>The record source of the suite's entity controls; the designer's templates have none.</summary>
+        public System.Windows.Forms.BindingSource EntityBindingSource { get; set; }
+        public Act.Framework.CustomEntities.CustomSubEntityManager<Gallanex.Common.Classes.CustomSubEntityGallanex> EntityManager { get; set; }
+
+        /// <summary>
+        /// The layout entry of the button as it stands: what the designer overlay saves of it, with its place, size,
+        /// stacking order and image (the overlay's undo, copy and paste rebuild buttons from it).
+        /// </summary>
+        public ButtonLayoutInfo CreateLayoutInfoFromButton()
+        {
+            var info = ButtonHelpers.CreateLayoutInfoFromButton(this);
+            info.ButtonName = ButtonName;
+            info.EventType = EventType;
+            info.EventName = EventName;
+            info.LayoutName = LayoutName;
+            info.EntityType = EntityType;
+            info.TableName = TableName;
+            info.TriggerFieldName = TriggerFieldName;
+            info.UserID = UserID;
+            info.DatabaseName = DatabaseName;
+            info.OnNavigate = OnNavigate;
+            info.IsActive = IsActive;
+            info.IsRunStartup = IsRunStartup;
+            info.IsRunShutdown = IsRunShutdown;
+            info.IsActiveFieldChanged = IsActiveFieldChanged;
+            info.IsActiveFormClose = IsActiveFormClose;
+            info.IsActiveFormOpen = IsActiveFormOpen;
+            info.IsRunSchedule = IsRunSchedule;
+            info.IsRunScheduleFileName = IsRunScheduleFileName;
+            info.OrderID = OrderID;
+            info.FormulaText = FormulaText;
+            info.FunctionText = FunctionText;
+            info.ResultsFieldText = ResultsFieldText;
+            info.OverrideFieldText = OverrideFieldText;
+            info.RuleCondition = RuleCondition;
+            info.RuleAction = RuleAction;
+            info.Left = Left;
+            info.Top = Top;
+            info.ZIndex = Parent == null ? 0 : Parent.Controls.GetChildIndex(this);
+            return info;
+        }
+
+        /// <summary>The width of the band along the button's edges that resizes it in the designer.</summary>
+        private const int ResizeBand = 6;
+
+        /// <summary>The edge or corner of the button under a point of its client area (None inside the band).</summary>
+        public Enumerators.ResizeHandle GetResizeHandle(System.Drawing.Point p)
+        {
+            bool left = p.X < ResizeBand, right = p.X >= Width - ResizeBand;
+            bool top = p.Y < ResizeBand, bottom = p.Y >= Height - ResizeBand;
+            if (top && left) return Enumerators.ResizeHandle.TopLeft;
+            if (top && right) return Enumerators.ResizeHandle.TopRight;
+            if (bottom && left) return Enumerators.ResizeHandle.BottomLeft;
+            if (bottom && right) return Enumerators.ResizeHandle.BottomRight;
+            if (top) return Enumerators.ResizeHandle.Top;
+            if (bottom) return Enumerators.ResizeHandle.Bottom;
+            if (left) return Enumerators.ResizeHandle.Left;
+            if (right) return Enumerators.ResizeHandle.Right;
+            return Enumerators.ResizeHandle.None;
+        }
+
         /// <summary>True for a button the designer's toolbar has just made, until the script editor has set it up.</summary>
         public bool RunWizard { get; set; }
 

@@ -18,7 +18,7 @@ namespace Act.Framework
         {
             Path = path;
             AddTable("User", "Name", "Role", "ContactID:Guid");
-            AddTable("Contact", "FullName", "Company", "Phone", "Email", "City");
+            AddTable("Contact", "FullName", "COMPANYNAME", "BUSINESS_PHONE", "BUSINESS_EMAIL", "BUSINESS_CITY");
             AddTable("Company", "Name", "Phone", "City");
             AddTable("Group", "Name", "Description", "ContactIDs");
             AddTable("Opportunity", "Name", "Stage", "Amount:Decimal", "ContactID:Guid");
@@ -36,6 +36,8 @@ namespace Act.Framework
             AddTable("ActivityType", "Name");
             AddTable("Priority", "Name");
             AddTable("Field", "Table", "Column", "DisplayName", "Alias", "DataType");
+            // The preferences PreferenceSet reads (a row without a user holds everyone's value).
+            AddTable("Preference", "Key", "Value", "User");
             AddDefinedColumns(path);
             Data.ReadXml(path, XmlReadMode.IgnoreSchema);
             Data.AcceptChanges();

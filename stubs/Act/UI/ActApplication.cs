@@ -36,6 +36,9 @@ namespace Act.UI
         public event ViewEventHandler ViewUnloaded;
 
         public Act.Framework.ActFramework ActFramework { get; private set; }
+
+        /// <summary>The host's plug-in setup.</summary>
+        public PluginManager PluginManager { get; } = new PluginManager();
         public ActApplicationState ApplicationState { get; private set; }
         public ActExplorer Explorer { get; private set; }
         public ActView CurrentView { get; private set; }

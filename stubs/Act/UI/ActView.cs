@@ -36,17 +36,23 @@ namespace Act.UI
             if (viewName == "Act.UI.IOpportunityView" && state.CurrentOpportunity != null) detail = state.CurrentOpportunity.Record;
             if (detail != null)
             {
-                // The record's layout, named as ACT!'s detail panel is (plug-ins add their buttons to it).
-                TableLayoutPanel fields = new TableLayoutPanel { Name = "PanelDetail", Dock = DockStyle.Fill, ColumnCount = 2, AutoScroll = true };
+                // The record's layout, named as ACT!'s detail panel is: a free layout, each field's label and box at
+                // their places (plug-ins place their buttons on it).
+                Panel fields = new Panel { Name = "PanelDetail", Dock = DockStyle.Fill, AutoScroll = true };
+                int y = 3;
                 foreach (DataColumn c in detail.Row.Table.Columns)
                 {
                     if (c.ColumnName == "ID" || c.DataType == typeof(Guid)) continue;
                     Record rec = detail;
                     string name = c.ColumnName;
-                    TextBox box = new TextBox { Name = name, Width = 300, Text = Convert.ToString(rec.Get(name)) };
+                    // The contact's fields in ACT!'s field controls, the other records' in text boxes.
+                    Control box = (viewName == "Act.UI.IContactDetailView" ? ContactDetailFields.Create(fw.Contacts, state.CurrentContact, name) : null)
+                                  ?? new TextBox { Text = Convert.ToString(rec.Get(name)) };
+                    box.Name = name; box.Width = 300; box.Location = new System.Drawing.Point(160, y);
                     box.TextChanged += delegate { rec.Set(name, box.Text); };
-                    fields.Controls.Add(new Label { Text = name, AutoSize = true });
+                    fields.Controls.Add(new Label { Text = name, AutoSize = true, Location = new System.Drawing.Point(3, y + 3) });
                     fields.Controls.Add(box);
+                    y += 26;
                 }
                 // As in ACT!: the layout above, the tabs below, a splitter between them (its name
                 // differs per view; companies and groups hold the layout in a split container).

@@ -152,7 +152,7 @@ namespace Act.UI
         /// become the current lookup of their kind.</summary>
         public DialogResult ShowAdvancedContactQuery(Act.Framework.Lookups.Criteria[] criteria)
         {
-            Act.Framework.Lookups.Criteria[] c = AskCriteria("Advanced Query - Contacts", new object[] { "FullName", "Company", "City", "Phone", "Email" }, criteria);
+            Act.Framework.Lookups.Criteria[] c = AskCriteria("Advanced Query - Contacts", new object[] { "FullName", "COMPANYNAME", "BUSINESS_CITY", "BUSINESS_PHONE", "BUSINESS_EMAIL" }, criteria);
             if (c == null) return DialogResult.Cancel;
             app.SetContactLookup(new Act.Framework.Lookups.ContactLookup(c));
             return DialogResult.OK;
@@ -211,7 +211,7 @@ namespace Act.UI
             using (Form f = new Form { Text = "Advanced Query", ClientSize = new System.Drawing.Size(330, 110), FormBorderStyle = FormBorderStyle.FixedDialog })
             {
                 ComboBox field = new ComboBox { Name = "cboField", Left = 12, Top = 12, Width = 120, DropDownStyle = ComboBoxStyle.DropDownList };
-                field.Items.AddRange(new object[] { "FullName", "Company", "City", "Phone", "Email" });
+                field.Items.AddRange(new object[] { "FullName", "COMPANYNAME", "BUSINESS_CITY", "BUSINESS_PHONE", "BUSINESS_EMAIL" });
                 field.SelectedIndex = 0;
                 TextBox value = new TextBox { Name = "txtValue", Left = 140, Top = 12, Width = 175 };
                 if (criteria != null && criteria.Length > 0) { field.SelectedItem = criteria[0].FieldName; value.Text = criteria[0].Text; }

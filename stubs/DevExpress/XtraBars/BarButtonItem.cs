@@ -18,6 +18,9 @@ namespace DevExpress.XtraBars
         /// <summary>Items of one group index (not 0) are pressed one at a time.</summary>
         public int GroupIndex { get; set; }
 
+        /// <summary>The pop-up menu or gallery a DropDown-style button opens, as set.</summary>
+        public PopupMenuBase DropDownControl { get; set; }
+
         /// <summary>True while the item shows pressed.</summary>
         public bool Down { get; set; }
     }

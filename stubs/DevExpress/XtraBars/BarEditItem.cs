@@ -11,5 +11,8 @@ namespace DevExpress.XtraBars
 
         public int EditWidth { get; set; }
         public int EditHeight { get; set; }
+
+        /// <summary>The item's width (the older name of EditWidth).</summary>
+        public int Width { get { return EditWidth; } set { EditWidth = value; } }
     }
 }

@@ -20,6 +20,10 @@ namespace DevExpress.XtraBars
         /// <summary>The item's small and large images, as set.</summary>
         public BarItemImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new BarItemImageOptions()); } }
 
+        /// <summary>The item's small and large images (older names of ImageOptions.Image and LargeImage).</summary>
+        public System.Drawing.Image Glyph { get { return ImageOptions.Image; } set { ImageOptions.Image = value; } }
+        public System.Drawing.Image LargeGlyph { get { return ImageOptions.LargeImage; } set { ImageOptions.LargeImage = value; } }
+
         /// <summary>Raises ItemClick as a click on the item does (nothing while disabled).</summary>
         public void PerformClick()
         {

@@ -7,5 +7,6 @@ namespace DevExpress.XtraBars
         public int LeftIndent { get; set; }
         public int RightIndent { get; set; }
         public int Width { get; set; }
+        public System.Drawing.StringAlignment TextAlignment { get; set; }
     }
 }

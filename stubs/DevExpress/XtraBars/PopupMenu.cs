@@ -18,11 +18,18 @@ namespace DevExpress.XtraBars
         /// <summary>Adds the item to the end of the menu.</summary>
         public void AddItem(BarItem item) { items.Add(item); }
 
+        private readonly BarItemLinkCollection itemLinks = new BarItemLinkCollection();
+
+        /// <summary>The menu's items as links (the designer adds them here); the menu shows them after AddItem's.</summary>
+        public BarItemLinkCollection ItemLinks { get { return itemLinks; } }
+
         /// <summary>The menu as a WinForms context menu whose entries raise their items' ItemClick.</summary>
         internal System.Windows.Forms.ContextMenuStrip ToContextMenuStrip()
         {
             var strip = new System.Windows.Forms.ContextMenuStrip();
-            foreach (BarItem item in items)
+            var shown = new System.Collections.Generic.List<BarItem>(items);
+            foreach (BarItemLink link in itemLinks) if (link.Item != null) shown.Add(link.Item);
+            foreach (BarItem item in shown)
             {
                 BarItem barItem = item;
                 var entry = new System.Windows.Forms.ToolStripMenuItem(barItem.Caption) { Enabled = barItem.Enabled };

@@ -74,6 +74,14 @@ Namespace Gallanex.ReportDesigner
         ''' <summary>Whether the filter criteria are printed in the report footer (the run window's check box).</summary>
         Public Property UseCriteriaInFooter As Boolean = False
 
+        ''' <summary>The report's detail bands, those inside detail report bands included (the dual filter panel reads them).</summary>
+        <System.ComponentModel.Browsable(False)>
+        Public ReadOnly Property DetailBandList As List(Of DetailBand)
+            Get
+                Return Global.Gallanex.Common.Reporting.Report.DetailBandList(Me)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -15,7 +15,7 @@ namespace Act.Framework.Activities
         public string DisplayName { get { return contact == null ? "" : contact.FullName; } }
 
         /// <summary>The contact's e-mail address (its Email column).</summary>
-        public string EmailAddress { get { return contact == null ? "" : contact.Record.Get<string>("Email", ""); } }
+        public string EmailAddress { get { return contact == null ? "" : contact.Record.Get<string>("BUSINESS_EMAIL", ""); } }
 
         public string CompanyName { get { return contact == null ? "" : contact.Company; } }
 

@@ -273,9 +273,9 @@ namespace Act.Framework.Activities
                 return string.Join(", ", names.ToArray());
             }
         }
-        public string ScheduledWithCompany { get { return FirstContactField("Company"); } }
-        public string ScheduledWithEmail { get { return FirstContactField("Email"); } }
-        public string ScheduledWithPhone { get { return FirstContactField("Phone"); } }
+        public string ScheduledWithCompany { get { return FirstContactField("COMPANYNAME"); } }
+        public string ScheduledWithEmail { get { return FirstContactField("BUSINESS_EMAIL"); } }
+        public string ScheduledWithPhone { get { return FirstContactField("BUSINESS_PHONE"); } }
         public string ScheduledWithPhoneExt { get { return FirstContactField("PhoneExt"); } }
         private string FirstContactField(string field)
         {

@@ -16,7 +16,7 @@ namespace Act.Framework.Companies
             string name = Record.Get<string>("Name", "");
             if (name.Length > 0)
                 foreach (Record c in Record.Store.Records("Contact"))
-                    if (string.Equals(c.Get<string>("Company", ""), name, System.StringComparison.OrdinalIgnoreCase)) found.Add(new Act.Framework.Contacts.Contact(c));
+                    if (string.Equals(c.Get<string>("COMPANYNAME", ""), name, System.StringComparison.OrdinalIgnoreCase)) found.Add(new Act.Framework.Contacts.Contact(c));
             return new Act.Framework.Contacts.ContactList(found);
         }
 

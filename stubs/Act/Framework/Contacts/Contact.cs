@@ -42,8 +42,8 @@ namespace Act.Framework.Contacts
         /// <summary>The contact's company name.</summary>
         public string Company
         {
-            get { return Record.Get<string>("Company", ""); }
-            set { Record.Set("Company", value); }
+            get { return Record.Get<string>("COMPANYNAME", ""); }
+            set { Record.Set("COMPANYNAME", value); }
         }
 
         /// <summary>User when a user of the database has this contact record, else Contact.</summary>
@@ -64,7 +64,7 @@ namespace Act.Framework.Contacts
         {
             get
             {
-                string email = Record.Get<string>("Email", "").Trim();
+                string email = Record.Get<string>("BUSINESS_EMAIL", "").Trim();
                 try { return email.Length > 0 && new System.Net.Mail.MailAddress(email).Address == email ? email : ""; }
                 catch (System.FormatException) { return ""; }
             }

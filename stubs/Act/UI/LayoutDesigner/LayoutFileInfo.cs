@@ -12,5 +12,8 @@ namespace Act.UI.LayoutDesigner
 
         /// <summary>The kind of record the layout shows.</summary>
         public LayoutType layoutType;
+
+        /// <summary>The layout's name: its file's name without folder and extension (empty without a file).</summary>
+        public string layoutName { get { return string.IsNullOrEmpty(fileName) ? string.Empty : System.IO.Path.GetFileNameWithoutExtension(fileName); } }
     }
 }

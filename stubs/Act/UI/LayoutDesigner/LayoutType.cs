@@ -23,6 +23,8 @@ namespace Act.UI.LayoutDesigner
         MainForm,
         StandardViewMenu,
         /// <summary>The layout whose actions the AI scripts run; read here as the contact layout.</summary>
-        Script
+        Script,
+        /// <summary>The layout of the window the AI designer overlay lies over; read here as the contact layout.</summary>
+        Window
     }
 }

@@ -21,6 +21,11 @@ namespace DevExpress.XtraBars.Ribbon
         public RibbonPageCollection Pages { get; } = new RibbonPageCollection();
         public RibbonQuickAccessToolbar Toolbar { get; } = new RibbonQuickAccessToolbar();
         public RibbonExpandCollapseItem ExpandCollapseItem { get; }
+
+        /// <summary>The mini toolbars of the ribbon, as added.</summary>
+        public System.Collections.Generic.List<RibbonMiniToolbar> MiniToolbars { get; } = new System.Collections.Generic.List<RibbonMiniToolbar>();
+
+        public RibbonOptionsPageCategories OptionsPageCategories { get; } = new RibbonOptionsPageCategories();
         public RibbonSearchEditItem SearchEditItem { get; }
 
         /// <summary>The look-and-feel controller the ribbon takes its style from, as set.</summary>
@@ -87,6 +92,11 @@ namespace DevExpress.XtraBars.Ribbon
         public DevExpress.XtraBars.BarItemImageOptions ApplicationButtonImageOptions { get { return applicationButtonImageOptions ?? (applicationButtonImageOptions = new DevExpress.XtraBars.BarItemImageOptions()); } }
         public string ApplicationButtonText { get; set; }
         public string ApplicationCaption { get; set; }
+        public DevExpress.Utils.SuperToolTip ApplicationButtonSuperTip { get; set; }
+
+        /// <summary>The application button's image (the older name of ApplicationButtonImageOptions.Image).</summary>
+        public System.Drawing.Image ApplicationIcon { get { return ApplicationButtonImageOptions.Image; } set { ApplicationButtonImageOptions.Image = value; } }
+        public bool TransparentEditors { get; set; }
 
         /// <summary>The editor settings the ribbon's edit items use.</summary>
         public System.Collections.Generic.List<DevExpress.XtraEditors.Repository.RepositoryItem> RepositoryItems { get; } = new System.Collections.Generic.List<DevExpress.XtraEditors.Repository.RepositoryItem>();

@@ -11,6 +11,9 @@ namespace DevExpress.XtraBars.Ribbon
         public RibbonPageGroupAlignment Alignment { get; set; }
         public DevExpress.Utils.DefaultBoolean CaptionButtonVisible { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
 
+        /// <summary>Whether the group shows its caption button (the older name of CaptionButtonVisible).</summary>
+        public bool ShowCaptionButton { get { return CaptionButtonVisible != DevExpress.Utils.DefaultBoolean.False; } set { CaptionButtonVisible = value ? DevExpress.Utils.DefaultBoolean.True : DevExpress.Utils.DefaultBoolean.False; } }
+
         /// <summary>The items the group shows, in order.</summary>
         public RibbonPageGroupItemLinkCollection ItemLinks { get; } = new RibbonPageGroupItemLinkCollection();
 

@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraEditors.Repository.RepositoryItemCheckedComboBoxEdit (outside code that can't be had): the in-place editor settings that a bar edit item names.
 namespace DevExpress.XtraEditors.Repository
 {
-    public class RepositoryItemCheckedComboBoxEdit : System.ComponentModel.ISupportInitialize
+    public class RepositoryItemCheckedComboBoxEdit : RepositoryItem
     {
         private readonly System.Collections.Generic.List<object> items = new System.Collections.Generic.List<object>();
         private readonly DevExpress.Utils.AppearanceObject appearance = new DevExpress.Utils.AppearanceObject();
@@ -13,8 +13,6 @@ namespace DevExpress.XtraEditors.Repository
 
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
 
-        public void BeginInit() { }
-
-        public void EndInit() { }
+        public DevExpress.XtraEditors.Controls.EditorButtonCollection Buttons { get; } = new DevExpress.XtraEditors.Controls.EditorButtonCollection();
     }
 }

@@ -4,5 +4,6 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItemProgressBar : RepositoryItem
     {
         // Name comes from RepositoryItem.
+        public bool UseParentBackground { get; set; }
     }
 }

@@ -1,13 +1,10 @@
 // Stands in for DevExpress.XtraEditors.Repository.RepositoryItemTextEdit (outside code that can't be had): the settings of a text editor (in place in a bar item, or a TextEdit's Properties).
 namespace DevExpress.XtraEditors.Repository
 {
-    public class RepositoryItemTextEdit : System.ComponentModel.ISupportInitialize
+    public class RepositoryItemTextEdit : RepositoryItem
     {
         private readonly System.Windows.Forms.TextBox owner;
 
-        /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
-        public void BeginInit() { }
-        public void EndInit() { }
         private char passwordChar;
 
         public RepositoryItemTextEdit() { }

@@ -8,5 +8,6 @@ namespace DevExpress.XtraEditors.Repository
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
         public int Maximum { get; set; }
         public int Middle { get; set; }
+        public ScrollThumbStyle ScrollThumbStyle { get; set; }
     }
 }

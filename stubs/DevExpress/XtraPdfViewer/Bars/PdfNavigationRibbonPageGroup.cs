@@ -3,5 +3,6 @@ namespace DevExpress.XtraPdfViewer.Bars
 {
     public class PdfNavigationRibbonPageGroup : DevExpress.XtraBars.Ribbon.RibbonPageGroup
     {
+        public DevExpress.XtraBars.Ribbon.RibbonPageGroupItemsLayout ItemsLayout { get; set; }
     }
 }

@@ -3,5 +3,8 @@ namespace DevExpress.XtraPdfViewer.Bars
 {
     public class PdfZoomRibbonPageGroup : DevExpress.XtraBars.Ribbon.RibbonPageGroup
     {
+        public DevExpress.XtraBars.Commands.Ribbon.ShowCaptionButtonMode ShowCaptionButtonMode { get; set; }
+
+        public DevExpress.XtraBars.Ribbon.RibbonPageGroupState State { get; set; }
     }
 }

@@ -91,5 +91,7 @@ namespace DevExpress.XtraPrinting.Preview
         public static System.Drawing.Image RibbonPrintPreview_ZoomOut { get { return Blank(16); } }
         public static System.Drawing.Image RibbonPrintPreview_ZoomOutLarge { get { return Blank(32); } }
         public static System.Drawing.Image run_Report_Green { get { return Blank(16); } }
+        public static System.Drawing.Image run_Report_Green_Small { get { return Blank(16); } }
+        public static System.Drawing.Image button_orange_shoppingCart { get { return Blank(32); } }
     }
 }

@@ -62,6 +62,18 @@ namespace DevExpress.XtraReports.UserDesigner
         VertSpaceMakeEqual,
         Zoom,
         ZoomIn,
-        ZoomOut
+        ZoomOut,
+        AlignCenters,
+        AlignMiddles,
+        MakeSameWidth,
+        MakeSameHeight,
+        MakeSameSize,
+        FontBold,
+        FontItalic,
+        FontUnderline,
+        JustifyLeft,
+        JustifyCenter,
+        JustifyRight,
+        JustifyJustify
     }
 }

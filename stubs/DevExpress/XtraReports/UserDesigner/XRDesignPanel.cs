@@ -29,10 +29,13 @@ namespace DevExpress.XtraReports.UserDesigner
             Report = report;
             host.RootComponent = report;
             host.Add(report, string.IsNullOrEmpty(report.Name) ? null : report.Name);
+            // The outline is filled and expanded in one update, drawn once at its end.
+            outline.BeginUpdate();
             outline.Nodes.Clear();
             System.Windows.Forms.TreeNode root = outline.Nodes.Add(report.DisplayName ?? report.Name ?? "Report");
             foreach (DevExpress.XtraReports.UI.Band band in report.Bands) AddToHost(band, root);
             root.ExpandAll();
+            outline.EndUpdate();
             host.Loading = false;
             host.OnLoadComplete();
             ReportState = ReportState.Opened;

@@ -10,6 +10,7 @@ namespace DevExpress.XtraReports.UserDesigner
         public DevExpress.XtraBars.Ribbon.RibbonControl RibbonControl { get; set; }
         public DevExpress.XtraBars.Ribbon.RibbonStatusBar RibbonStatusBar { get; set; }
         public XRDesignDockManager XRDesignDockManager { get; set; }
+        public XRDesignPanel XRDesignPanel { get; set; }
 
         /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
         public void BeginInit() { }

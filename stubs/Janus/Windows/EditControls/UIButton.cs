@@ -32,5 +32,19 @@ namespace Janus.Windows.EditControls
 
         /// <summary>The button's look in its states, as set.</summary>
         public UIButtonStateStyles StateStyles { get; } = new UIButtonStateStyles();
+
+        /// <summary>The colour of the border of a flat button: the button's flat border.</summary>
+        public System.Drawing.Color FlatBorderColor
+        {
+            get { return FlatAppearance.BorderColor; }
+            set { FlatAppearance.BorderColor = value; }
+        }
+
+        /// <summary>Whether the button is drawn with the system's visual style (false: its own back colour).</summary>
+        public bool UseThemes
+        {
+            get { return UseVisualStyleBackColor; }
+            set { UseVisualStyleBackColor = value; }
+        }
     }
 }

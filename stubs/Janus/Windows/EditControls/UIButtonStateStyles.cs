@@ -7,5 +7,8 @@ namespace Janus.Windows.EditControls
 
         /// <summary>The look while the pointer is over the button.</summary>
         public Janus.Windows.UI.FormatStyle HotFormatStyle { get; } = new Janus.Windows.UI.FormatStyle();
+
+        /// <summary>The look while the button is selected, as set.</summary>
+        public Janus.Windows.UI.FormatStyle SelectedFormatStyle { get; } = new Janus.Windows.UI.FormatStyle();
     }
 }

@@ -491,7 +491,7 @@ namespace Gallanex.AI.UI
             this.evtToDrag.EntityName = "CONTACT";
             this.evtToDrag.EntityType = null;
             this.evtToDrag.EventName = "Event Name";
-            this.evtToDrag.EventType = CustomAIControls.Enumerators.AiDesignMode.Event;
+            this.evtToDrag.EventType = Enumerators.AiDesignMode.Event;
             this.evtToDrag.FormulaText = null;
             this.evtToDrag.FunctionText = null;
             this.evtToDrag.HostApplication = null;
@@ -547,7 +547,7 @@ namespace Gallanex.AI.UI
             this.btnToDrag.EntityName = "CONTACT";
             this.btnToDrag.EntityType = null;
             this.btnToDrag.EventName = "Button Text";
-            this.btnToDrag.EventType = CustomAIControls.Enumerators.AiDesignMode.Button;
+            this.btnToDrag.EventType = Enumerators.AiDesignMode.Button;
             this.btnToDrag.FormulaText = null;
             this.btnToDrag.FunctionText = null;
             this.btnToDrag.HostApplication = null;
@@ -633,7 +633,7 @@ namespace Gallanex.AI.UI
             this.tbToDrag.EntityName = "CONTACT";
             this.tbToDrag.EntityType = null;
             this.tbToDrag.EventName = "Toolbar Text";
-            this.tbToDrag.EventType = CustomAIControls.Enumerators.AiDesignMode.Toolbar;
+            this.tbToDrag.EventType = Enumerators.AiDesignMode.Toolbar;
             this.tbToDrag.FormulaText = null;
             this.tbToDrag.FunctionText = null;
             this.tbToDrag.HostApplication = null;
@@ -891,7 +891,7 @@ namespace Gallanex.AI.UI
             // A null result means the edit was abandoned and the selection keeps its settings. On
             // success only the script and trigger fields are copied back; name, image and text
             // stay as edited in this palette.
-            var btn = AIButtonHelper.EditButton(HostApplication, HostFramework, ACTTableName.ContactDetails, "CONTACT", this.PreferencesAI, true, selectedButton, false,null, this.Parent);
+            var btn = AIButtonHelper.EditButton(HostApplication, HostFramework, ACTTableName.CONTACT, "CONTACT", this.PreferencesAI, true, selectedButton, false,null, this.Parent);
 
             if (btn != null)
             {
