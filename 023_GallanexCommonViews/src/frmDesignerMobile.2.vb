@@ -385,7 +385,7 @@ Partial Public Class frmDesignerMobile
     Private Sub XtraTabControl1_SelectedPageChanging(ByVal sender As Object, ByVal e As DevExpress.XtraTab.TabPageChangingEventArgs)
 
         Try
-            Select Case CType(e, DevExpress.XtraTab.TabPageChangedEventArgs).Page.Name
+            Select Case e.Page.Name
                 Case Me.TabColumns.Name
 
                 Case Me.TabColorRules.Name

@@ -235,7 +235,7 @@ Partial Public Class frmDesignerMobile
             ' Each saved layout is listed by file name without extension, e.g. "Sales.layout"
             ' shows as "Sales".
             For Each FileInfo In Dir.GetFiles("*.layout")
-                lstColumnSets.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(JustFileNameNoExt(FileInfo.Name), 0))
+                lstColumnSets.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(Computer.JustFileNameNoExt(FileInfo.Name), 0))
             Next
 
             Dim strProposedLayoutFileName As String = String.Empty
@@ -270,7 +270,7 @@ Partial Public Class frmDesignerMobile
             ' Compares without case and selects the first match. If no saved layout matches,
             ' nothing is selected.
             For Each writer In Me.lstColumnSets.Items
-                If JustFileNameNoExt(strProposedLayoutFileName).ToUpper = writer.Value.ToString.ToUpper Then
+                If Computer.JustFileNameNoExt(strProposedLayoutFileName).ToUpper = writer.Value.ToString.ToUpper Then
                     lstColumnSets.SelectedItem = writer
                     Exit For
                 End If

@@ -9,6 +9,7 @@ Imports Gallanex.Common.DocEngine
 Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.GridEx
 Imports Gallanex.Common.Utilities.Objects
+Imports ObjectNamed = Gallanex.Common.Utilities.Objects.ObjectNamed
 Imports Gallanex.Common.Utilities.Dates
 Imports DevExpress.Utils
 Imports Gallanex.Common.Utilities.Progress

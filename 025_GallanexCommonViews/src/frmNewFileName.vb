@@ -6,6 +6,15 @@ Public Class frmNewFileName
 
     Dim PreferencesEntity As Preferences_View
     Dim FilePath As String = String.Empty
+    Dim FileExtension As String = ".Layout"
+
+    ''' <summary>
+    ''' With the extension (dot included) the existence check uses (the form 023's callers open).
+    ''' </summary>
+    Public Sub New(ByVal cPreferencesEntity As Preferences_View, ByVal FilePath As String, ByVal FileExtension As String)
+        Me.New(cPreferencesEntity, FilePath)
+        Me.FileExtension = FileExtension
+    End Sub
 
     Public Sub New(ByVal cPreferencesEntity As Preferences_View, ByVal FilePath As String)
 
@@ -34,7 +43,7 @@ Public Class frmNewFileName
 
 
         'check if layout file exists and ask before replacing it
-        If System.IO.File.Exists(FilePath & txtLayoutName.Text.Trim & ".Layout") Then
+        If System.IO.File.Exists(FilePath & txtLayoutName.Text.Trim & FileExtension) Then
             ' Answering No leaves the dialog open so the name can be edited.
             If MessageBox.Show("Layout already exists." & ControlChars.CrLf & "Do you want to replace it?", "Save Layout", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
                 Exit Sub

@@ -11,6 +11,12 @@ Partial Public Class FormGallanex
     Dim start_point As Point
     Dim resizing As Boolean
     Private _draggable As Boolean
+    ''' <summary>
+    ''' The save and cancel of a mobile dialog's top bar (006's activity form declares the same pair). No
+    ''' folder's FormGallanex holds that bar, so nothing here raises them.
+    ''' </summary>
+    Public Event MobileSave()
+    Public Event MobileCancel()
 
 #Region "Form Events"
     Dim exclude_list As String
