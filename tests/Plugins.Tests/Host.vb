@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Windows.Forms
 
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
-<Assembly: Xunit.TestCollectionOrderer("Plugins.Tests.SmartNotesFirst", "Plugins.Tests")>
 
 ''' <summary>The host's start for one plug-in assembly, and a user's hand on menus and dialogs.</summary>
 Friend Module Host
@@ -88,17 +87,3 @@ Friend Module Host
     End Function
 
 End Module
-
-''' <summary>
-''' The test classes run one after another in one process, SmartNotes' first and then by name: the plug-ins keep
-''' Shared state (ACT! loads each once a process), and a note's colour no longer reaches the new host's data
-''' after the Attendee test's plug-ins have run.
-''' </summary>
-Public Class SmartNotesFirst
-    Implements Xunit.ITestCollectionOrderer
-
-    Public Function OrderTestCollections(ByVal Collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
-        Return Collections.OrderBy(Function(C) If(C.DisplayName.Contains("SmartNotesTests"), 0, 1)).ThenBy(Function(C) C.DisplayName)
-    End Function
-
-End Class

@@ -1,6 +1,8 @@
 Imports System.Windows.Forms
 Imports Xunit
 
+<Assembly: Xunit.TestCollectionOrderer("Plugins.Tests.SmartNotesFirst", "Plugins.Tests")>
+
 ''' <summary>SmartNotes: sticky notes on ACT! records, behind its registration (a trial in its days counts as in use).</summary>
 Public Class SmartNotesTests
 
@@ -90,5 +92,19 @@ Public Class SmartNotesTests
             Assert.Equal(Picked.ToArgb(), Shown.ToArgb())
         End Using
     End Sub
+
+End Class
+
+''' <summary>
+''' The test classes run one after another in one process, SmartNotes' first and then by name: the plug-ins keep
+''' Shared state (ACT! loads each once a process), and a note's colour no longer reaches the new host's data
+''' after the Attendee test's plug-ins have run.
+''' </summary>
+Public Class SmartNotesFirst
+    Implements Xunit.ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal Collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
+        Return Collections.OrderBy(Function(C) If(C.DisplayName.Contains("SmartNotesTests"), 0, 1)).ThenBy(Function(C) C.DisplayName)
+    End Function
 
 End Class
