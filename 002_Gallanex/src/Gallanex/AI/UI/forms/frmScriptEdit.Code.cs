@@ -128,23 +128,14 @@ namespace Gallanex.AI.UI.forms
                 MessageBox.Show("Please describe what the script should do.", "Impact AI Studio");
                 return;
             }
-            try
+            await WithWaitCursor(async () =>
             {
-                UseWaitCursor = true;
                 AiScriptResult result = await new OpenAIScriptManager().GenerateScriptAsync(HostFramework, prompt);
                 ReplaceScript(result.Script);
                 if (string.IsNullOrWhiteSpace(txtButtonText.Text) && !string.IsNullOrWhiteSpace(result.ButtonText))
                     txtButtonText.Text = result.ButtonText;
                 ShowScript(true);
-            }
-            catch (Exception ex)
-            {
-                MessageBox.Show(ex.Message, "Impact AI Studio", MessageBoxButtons.OK, MessageBoxIcon.Error);
-            }
-            finally
-            {
-                UseWaitCursor = false;
-            }
+            });
         }
 
         /// <summary>Has the AI rework the current script along the prompt.</summary>
@@ -155,32 +146,32 @@ namespace Gallanex.AI.UI.forms
                 await TrySend();
                 return;
             }
-            try
+            await WithWaitCursor(async () =>
             {
-                UseWaitCursor = true;
                 string repairPrompt = txtPrompt.Text.Trim() + "\r\n\r\n" + RichEditScript.Text;
                 ReplaceScript(await new OpenAIScriptManager().RepairScriptAsync(HostFramework, repairPrompt));
                 ShowScript(true);
-            }
-            catch (Exception ex)
-            {
-                MessageBox.Show(ex.Message, "Impact AI Studio", MessageBoxButtons.OK, MessageBoxIcon.Error);
-            }
-            finally
-            {
-                UseWaitCursor = false;
-            }
+            });
         }
 
         /// <summary>Has the AI coach rewrite the prompt into a better one.</summary>
         private async Task CoachPrompt()
         {
             if (txtPrompt.Text.Trim().Length == 0) return;
+            await WithWaitCursor(async () =>
+            {
+                AiCoachResult result = await new OpenAICoachManager().GenerateCoachPromptAsync(txtPrompt.Text.Trim());
+                if (!string.IsNullOrWhiteSpace(result.Prompt)) txtPrompt.Text = result.Prompt;
+            });
+        }
+
+        /// <summary>Runs an AI call under the wait cursor; its failure is shown to the user.</summary>
+        private async Task WithWaitCursor(Func<Task> work)
+        {
             try
             {
                 UseWaitCursor = true;
-                AiCoachResult result = await new OpenAICoachManager().GenerateCoachPromptAsync(txtPrompt.Text.Trim());
-                if (!string.IsNullOrWhiteSpace(result.Prompt)) txtPrompt.Text = result.Prompt;
+                await work();
             }
             catch (Exception ex)
             {
