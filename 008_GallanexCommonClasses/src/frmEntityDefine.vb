@@ -822,15 +822,17 @@ Public Class frmEntityDefine
     Private Sub llInterfaceOptions_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llInterfaceOptions.LinkClicked
         Try
 
-            ' Only the first AvailViews row whose name matches, compared case-insensitively, opens
-            ' the dialog. Settings are saved only when that dialog returns Yes.
-            For Each CustomViewRow As ModuleOptions.AvailViewsRow In AvailViews.Rows
-                If EntityDescriptor.Name.ToString.ToUpper = CustomViewRow.ViewCustomTableName.ToUpper Then
+            ' Only the first CustomViews row whose name matches, compared case-insensitively, opens
+            ' the dialog (its tab, menu, view and calendar settings are that table's columns). Settings
+            ' are saved only when that dialog returns Yes.
+            Dim dsEntities As DataSet = Preferences.GetSubEntitiesDataSet(HostFramework)
+            For Each CustomViewRow As DataRow In dsEntities.Tables("CustomViews").Rows
+                If EntityDescriptor.Name.ToString.ToUpper = CustomViewRow("Name").ToString.ToUpper Then
                     Dim lframe As New frmEntityDefineInterfaceOptions(HostFramework, EntityDescriptor, _
                                                                       CustomViewRow, Preferences)
 
                     If lframe.ShowDialog() = Windows.Forms.DialogResult.Yes Then
-                        Preferences.SaveModulesDataSet(HostFramework, AvailViews)
+                        Preferences.SaveSubEntitiesDataSet(dsEntities)
                         RefreshGUI()
                     End If
                     Exit For

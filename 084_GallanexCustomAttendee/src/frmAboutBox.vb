@@ -47,4 +47,9 @@ Public Class frmAboutBox
         Close()
     End Sub
 
+    ' The plug-in shows the box modeless, where a button's DialogResult doesn't close it.
+    Private Sub CancelButton1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CancelButton1.Click
+        Close()
+    End Sub
+
 End Class

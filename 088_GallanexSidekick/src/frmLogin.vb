@@ -50,7 +50,7 @@ Public Class frmLogin
         Me.Preferences = Preferences
         Me.PadFile = PadFile
         txtDatabase.Text = PadFile
-        If Preferences IsNot Nothing Then txtUser.Text = Preferences.GetValue("Lastusr")
+        If Preferences IsNot Nothing AndAlso Preferences.GetValue("Lastusr") <> String.Empty Then txtUser.Text = Security.Decrypt(Preferences.GetValue("Lastusr"))
     End Sub
 
     Private Sub InitializeComponent()

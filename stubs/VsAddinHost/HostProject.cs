@@ -28,7 +28,13 @@ namespace VsAddinHost
 
         public Properties Properties
         {
-            get { return Facade.As<Properties>(new HostProperties(AssemblyProperties.Select(n => new HostProperty(n, () => Read(FullName, null, n), v => Write(FullName, null, n, v))))); }
+            get { return Facade.As<Properties>(new HostProperties(AssemblyProperties.Select(n => new HostProperty(n, () => Read(FullName, null, Element(n)), v => Write(FullName, null, Element(n), v))))); }
+        }
+
+        // The Title property is the assembly's title, AssemblyTitle in the project file.
+        private static string Element(string property)
+        {
+            return property == "Title" ? "AssemblyTitle" : property;
         }
 
         public ConfigurationManager ConfigurationManager

@@ -97,6 +97,47 @@ namespace AI.Tests
         }
 
         /// <summary>
+        /// The AI panel docks into the contact detail view once and stays there: after the user goes to the
+        /// groups and back to the contacts, the panel and its splitter are still in the view, not disposed.
+        /// </summary>
+        [Fact]
+        public void AIPanelStaysInTheContactDetailViewWhenItIsShownAgain()
+        {
+            AIAU plugin = ActHost.PluginLoader.CreatePlugins(typeof(AIAU).Assembly).OfType<AIAU>().Single();
+            string error = null;
+            var hand = new Timer { Interval = 150 };
+            hand.Tick += (s, e) =>
+            {
+                foreach (Form form in Application.OpenForms.Cast<Form>().ToList())
+                {
+                    if (!form.Visible) continue;
+                    if (form is Gallanex.AI.UI.forms.frmAiError)
+                        error = error ?? form.GetType().GetFields(BindingFlags.Instance | BindingFlags.NonPublic)
+                            .Select(f => f.GetValue(form)).OfType<Exception>().Select(x => x.ToString()).FirstOrDefault() ?? form.Text;
+                    form.Close();
+                }
+            };
+            hand.Start();
+            using (var app = new ActApplication())
+            {
+                plugin.OnLoad(app);
+                app.Show();
+                app.Logon(SampleCopy(), "Alex Reed", "");
+                ((PreferencesAI)Field(plugin, "Preferences")).SetValue("CurrentView.Contact_DetailView.Visible", "TRUE");
+                app.UIContactManager.ShowDetailView();
+                var panel = (Control)Field(plugin, "pnlContactDetails");
+                app.UIGroupManager.ShowListView();
+                app.UIContactManager.ShowDetailView();
+                hand.Stop();
+
+                Assert.Null(error);
+                Assert.Same(app.CurrentView, panel.Parent);
+                Assert.False(((Control)Field(plugin, "pnlContactDetailsSplitter")).IsDisposed);
+                plugin.OnUnLoad();
+            }
+        }
+
+        /// <summary>
         /// The AI registration keeps its own record (RegistrationAIHost.xml) beside Impact's, so that Impact's
         /// record and key are not taken for the AI's.
         /// </summary>

@@ -14,10 +14,10 @@ Public Class AutoRefreshTests
         Dim Data As String = Host.SampleCopy()
         Using App As Act.UI.ActApplication = Host.Start(GetType(AutoRefresh), Data)
             Assert.NotNull(Host.MenuItem(App, AutoRefresh.Gallanex_URN_ViewName))
-            Dim View As Control = App.CurrentView
-            Host.Find(View, "FullName").Text = "Alex Reed-Smith"
+            Dim Box As Control = Host.Find(App.CurrentView, "FullName")
+            Box.Text = "Alex Reed-Smith"
             Host.Pump(7500)
-            Assert.NotSame(View, App.CurrentView)
+            Assert.NotSame(Box, Host.Find(App.CurrentView, "FullName"))
         End Using
         Dim Saved As New Act.Framework.ActFramework
         Saved.LogOn(Data, "Alex Reed", "")

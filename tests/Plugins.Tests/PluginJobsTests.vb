@@ -71,7 +71,7 @@ Public Class PluginJobsTests
         Assert.True(CanActivate)
     End Sub
 
-    ''' <summary>DymoAct: on the contact detail view its Print Labels command opens the label window over the current contact.</summary>
+    ''' <summary>DymoAct: the Labels button it adds to the contact detail toolbar opens the label window over the current contact.</summary>
     <Fact>
     Public Sub DymoPrintLabelsOpensLabelWindow()
         Dim Seen As String = Nothing
@@ -84,7 +84,9 @@ Public Class PluginJobsTests
                                                                                                                         Seen = F.Text
                                                                                                                         F.Close()
                                                                                                                     End Sub))
-            App.ExecuteCommand("act-ui://com.act/application/menu/tools/DYMOREPORT")
+            ' The button the plug-in adds to the contact detail view's toolbar.
+            Dim Bar As ToolStrip = CType(App.Controls("Contact Detail Toolbar"), ToolStrip)
+            Bar.Items("act-ui://com.act/application/menu/tools/DYMOREPORT").PerformClick()
         End Using
         Assert.Equal("ACT DYMO", Seen)
     End Sub

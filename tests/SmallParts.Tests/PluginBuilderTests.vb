@@ -58,6 +58,7 @@ Public Class PluginBuilderTests
         Assert.Equal("GallanexAddons.myACTPlugin.DLL", project.Descendants("AssemblyName").Single().Value)
         Assert.Equal("Gallanex Computing, Inc.", project.Descendants("Company").Single().Value)
         Assert.Equal("About myACTPlugin", project.Descendants("Description").Single().Value)
+        Assert.Equal("myACTPlugin", project.Descendants("AssemblyTitle").Single().Value)
         Assert.True(File.Exists(Path.Combine(solution, "SDKExample.vb")))
         Dim user As XElement = XDocument.Load(Path.Combine(solution, "myACTPlugin.vbproj.user")).Root
         Assert.Equal({"Program", "Program"}, user.Descendants("StartAction").Select(Function(e) e.Value).ToArray())

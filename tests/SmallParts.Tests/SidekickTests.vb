@@ -35,6 +35,11 @@ Public Class SidekickTests
         Assert.NotNull(Host.Find(Main, "usrViewContactList"))
         ' The user is kept encrypted, as the automatic log-on reads it back.
         Assert.Equal("Alex Reed", Security.Decrypt(Preferences().GetValue("Lastusr")))
+        ' View > Notes, from the menu bar's View menu, shows the notes list.
+        Dim View As ToolStripDropDownItem = CType(CType(Host.Find(Main, "UiCmdBarTopMenu"), ToolStrip).Items("mnuView"), ToolStripDropDownItem)
+        View.DropDownItems("mnuViewNotes").PerformClick()
+        Host.Pump(1000)
+        Assert.NotNull(Host.Find(Main, "usrViewNotes"))
         Main.Close()
         File.Delete(Data)
     End Sub
@@ -48,13 +53,19 @@ Public Class SidekickTests
         Prefs.SetValue("Lastpw", "")
         Prefs.SetValue("LastPadFile", Data)
         Prefs.SetValue("DatabaseList", "")
-        Dim Steps As Timer = Host.OnWindows("frmLogin", DialogResult.Cancel)
+        Dim Shown As String = Nothing
+        Dim Steps As Timer = Host.OnWindows("frmLogin", CType(Sub(F As Form)
+                                                                 Shown = CType(F, Gallanex.Sidekick.frmLogin).UserName
+                                                                 F.DialogResult = DialogResult.Cancel
+                                                             End Sub, Action(Of Form)))
         Dim Main As New Gallanex.Sidekick.frmSidekick
         Main.Show()
         Host.Pump(3000)
         Steps.Stop()
 
         Assert.Equal("SideKick 2011 for ACT!", Main.Text)
+        ' The log-on window offers the saved user as typed, not as stored.
+        Assert.Equal("Nobody", Shown)
         Assert.True(Host.Find(Main, "pnlWelcome").Visible)
         Dim List As ListBox = CType(Host.Find(Main, "lbDatabases"), ListBox)
         Assert.Equal(Data, CStr(CType(List.SelectedItem, ObjectNamed).Value))

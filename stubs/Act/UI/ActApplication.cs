@@ -24,6 +24,8 @@ namespace Act.UI
         private readonly List<ToolStrip> toolBars = new List<ToolStrip>();
         private readonly StatusStrip status = new StatusStrip();
         internal CalendarViewMode CalendarMode = CalendarViewMode.Day;
+        // The views shown in this session, one per view name: as in ACT!, a view is kept (with what plug-ins added to it) until logoff.
+        private readonly Dictionary<string, ActView> views = new Dictionary<string, ActView>();
 
         public event EventHandler AfterLogon;
         public event EventHandler BeforeLogoff;
@@ -121,8 +123,7 @@ namespace Act.UI
 
             CommandBar menus = new CommandBar("Connected Menus");
             Explorer.CommandBarCollection.Bars.Add(menus);
-            CommandBar reports = new CommandBar("Reports");
-            Explorer.CommandBarCollection.Bars.Add(reports);
+            foreach (string bar in viewBars.Keys) Explorer.CommandBarCollection.Bars.Add(new CommandBar(bar));
             CommandBarControl root = new CommandBarControl("", UrnMenu);
             menus.ControlCollection.Items.Add(root);
             string[][] items =
@@ -135,7 +136,7 @@ namespace Act.UI
                 new[] { "schedule", "&Schedule", "call:Call...", "meeting:Meeting...", "todo:To-Do..." },
                 new[] { "write", "&Write", "mailmerge:Mail Merge..." },
                 new[] { "report", "&Reports", "reportlist:Report List", "contactreport:Contact Report..." },
-                new[] { "tools", "&Tools" },
+                new[] { "tools", "&Tools", "definefields:Define Fields...", "designlayouts:Design Layouts" },
                 new[] { "help", "&Help", "about:About ACT!" },
             };
             foreach (string[] m in items)
@@ -148,6 +149,12 @@ namespace Act.UI
                     top.AddSubItem(new CommandBarButton(p[1], p[1], null, top.Urn + "/" + p[0], null, null));
                 }
             }
+            foreach (string layout in new[] { "contact:Contact", "group:Groups", "company:Company", "opportunity:Opportunity" })
+            {
+                string[] p = layout.Split(':');
+                menus.ControlCollection[UrnMenu + "/tools/designlayouts"].AddSubItem(new CommandBarButton(p[1], p[1], null, UrnMenu + "/tools/designlayouts/" + p[0], null, null));
+            }
+            CommandBar reports = Explorer.CommandBarCollection["Reports"];
             reports.ControlCollection.Items.Add(new CommandBarButton("Run Report", "Run Report", null, "act-ui://com.act/application/reports/run", null, null));
             reports.ControlCollection.Items.Add(new CommandBarButton("Edit Report", "Edit Report", null, "act-ui://com.act/application/reports/edit", null, null));
             RegisterBuiltInCommands();
@@ -162,7 +169,8 @@ namespace Act.UI
                 navBar.Groups.Add(nav[0], nav[0]).Container.Controls.Add(b);
                 navBar.Groups[nav[0]].Tag = urn;
             }
-            navBar.GroupClick += (s, e) => ExecuteCommand((string)e.Group.Tag);
+            // The host's own groups carry their command's URN; a plug-in's groups keep what it put there.
+            navBar.GroupClick += (s, e) => { string urn = e.Group.Tag as string; if (urn != null) ExecuteCommand(urn); };
             Controls.Add(viewPanel);
             Controls.Add(navBar);
             brandingBar.Controls.Add(new Label { Name = "brandingLabel", Text = "ACT!", AutoSize = true });
@@ -199,6 +207,7 @@ namespace Act.UI
         protected override void Dispose(bool disposing)
         {
             CommandBarControl.AnyChanged -= CommandBarsChanged;
+            if (disposing) foreach (ActView kept in views.Values) kept.Dispose();
             base.Dispose(disposing);
         }
 
@@ -217,7 +226,7 @@ namespace Act.UI
             toolBars.Clear();
             foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)
             {
-                if (bar == menus || !bar.IsVisible || (bar.Name == "Reports" && CurrentViewName != "Act.UI.IReportListView")) continue;
+                if (bar == menus || !bar.IsVisible || !ShownInCurrentView(bar)) continue;
                 ToolStrip strip = new ToolStrip { Name = bar.Name };
                 foreach (CommandBarControl c in bar.ControlCollection)
                     if (c.IsVisible) strip.Items.Add(MenuItem(c));
@@ -246,8 +255,28 @@ namespace Act.UI
             return item;
         }
 
-        /// <summary>The command bars the current view shows: every bar but the menus, the Reports bar only in
-        /// the report list.</summary>
+        /// <summary>ACT!'s bars that belong to one view, with the view that shows them.</summary>
+        private static readonly Dictionary<string, string> viewBars = new Dictionary<string, string>
+        {
+            { "Reports", "Act.UI.IReportListView" },
+            { "Contact Detail Toolbar", "Act.UI.IContactDetailView" },
+            { "Contact List Toolbar", "Act.UI.IContactListView" },
+            { "Company Detail Toolbar", "Act.UI.ICompanyDetailView" },
+            { "Company List Toolbar", "Act.UI.ICompanyListView" },
+            { "Group Detail Toolbar", "Act.UI.IGroupDetailView" },
+            { "Group List Toolbar", "Act.UI.IGroupListView" },
+            { "Opportunity Detail Toolbar", "Act.UI.IOpportunityView" },
+            { "Opportunity List Toolbar", "Act.UI.IOpportunityListView" },
+        };
+
+        private bool ShownInCurrentView(CommandBar bar)
+        {
+            string view;
+            return !viewBars.TryGetValue(bar.Name, out view) || view == CurrentViewName;
+        }
+
+        /// <summary>The command bars the current view shows: every bar but the menus, a view's own bar only in
+        /// that view.</summary>
         public CommandBar[] CurrentViewCommandBars
         {
             get
@@ -255,7 +284,7 @@ namespace Act.UI
                 List<CommandBar> bars = new List<CommandBar>();
                 CommandBar menus = Explorer.CommandBarCollection["Connected Menus"];
                 foreach (CommandBar bar in Explorer.CommandBarCollection.Bars)
-                    if (bar != menus && (bar.Name != "Reports" || CurrentViewName == "Act.UI.IReportListView")) bars.Add(bar);
+                    if (bar != menus && ShownInCurrentView(bar)) bars.Add(bar);
                 return bars.ToArray();
             }
         }
@@ -355,7 +384,9 @@ namespace Act.UI
         /// <summary>Shows a view by the name of its ACT! interface; raises ViewLoaded and CurrentViewChanged.</summary>
         internal void ShowView(string viewName)
         {
-            ActView view = new ActView(this, viewName);
+            ActView view;
+            if (views.TryGetValue(viewName, out view)) view.ShowRecords(this);
+            else views[viewName] = view = new ActView(this, viewName);
             if (CurrentView != null && ViewUnloaded != null)
                 foreach (ViewEventHandler handler in ViewUnloaded.GetInvocationList())
                     try { handler(this, new ViewEventArgs(CurrentView)); }
@@ -374,7 +405,11 @@ namespace Act.UI
         private void SetView(ActView view)
         {
             viewPanel.Controls.Clear();
-            if (CurrentView != null) CurrentView.Dispose();
+            if (view == null)
+            {
+                foreach (ActView kept in views.Values) kept.Dispose();
+                views.Clear();
+            }
             CurrentView = view;
             if (view != null) viewPanel.Controls.Add(view);
             BuildMenus();
@@ -383,7 +418,7 @@ namespace Act.UI
         /// <summary>Shows the named view again from the records (when it is the current one).</summary>
         public void RefreshView(string viewName)
         {
-            if (CurrentView != null && viewName == CurrentViewName) SetView(new ActView(this, viewName));
+            if (CurrentView != null && viewName == CurrentViewName) CurrentView.ShowRecords(this);
         }
 
         /// <summary>Shows the current view again from the records.</summary>

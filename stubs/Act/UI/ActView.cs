@@ -15,48 +15,96 @@ namespace Act.UI
         public FormWindowState WindowState { get { Form f = FindForm(); return f == null ? FormWindowState.Normal : f.WindowState; } }
 
         internal readonly string ViewName;
-        private readonly CalendarViewMode mode;
+        private CalendarViewMode mode;
+        // What the view made (plug-ins add controls of their own beside and in them): the record's layout
+        // with its fields' labels and boxes, or the list's grid.
+        private readonly List<Control> own = new List<Control>();
+        private readonly List<Control> fieldControls = new List<Control>();
+        private Panel fields;
+        private DataGridView grid;
+        private Label title;
 
         public CalendarViewMode ViewMode { get { return mode; } }
 
         internal ActView(ActApplication app, string viewName)
         {
             ViewName = viewName;
-            mode = app.CalendarMode;
+            Name = viewName.Replace("Act.UI.I", "");   // as ACT!'s views are named (plug-ins find them so)
             Dock = DockStyle.Fill;
-            Label title = new Label { Dock = DockStyle.Top, Height = 24, Font = new System.Drawing.Font(Font, System.Drawing.FontStyle.Bold),
-                                      Text = viewName.Replace("Act.UI.I", "").Replace("View", " view") + (viewName == "Act.UI.ICalendarView" ? " (" + mode + ")" : "") };
+            ShowRecords(app);
+        }
+
+        /// <summary>Shows the current records in the view again (the current record's fields, or the list's rows),
+        /// as ACT!'s kept views do each time they are shown; the controls plug-ins added stay.</summary>
+        internal void ShowRecords(ActApplication app)
+        {
+            mode = app.CalendarMode;
             ActFramework fw = app.ActFramework;
-            if (fw == null || !fw.IsLoggedOn) { Controls.Add(title); return; }
+            bool loggedOn = fw != null && fw.IsLoggedOn;
+            Record detail = loggedOn ? DetailRecord(app.ApplicationState) : null;
+            if (loggedOn && detail != null && fields != null) { title.Text = TitleText(); ShowFields(app, detail); return; }
+            if (loggedOn && detail == null && grid != null) { title.Text = TitleText(); grid.DataSource = Rows(app, ViewName); return; }
+            // The view's kind changed (or it is new): made anew, the plug-ins' controls kept behind it as they were.
+            List<Control> foreign = new List<Control>();
+            foreach (Control c in Controls) if (!own.Contains(c)) foreign.Add(c);
+            foreach (Control c in own) { Controls.Remove(c); c.Dispose(); }
+            own.Clear(); fieldControls.Clear(); fields = null; grid = null;
+            Build(app, loggedOn, detail);
+            foreach (Control c in Controls) if (!foreign.Contains(c)) own.Add(c);
+            foreach (Control c in foreign) c.SendToBack();
+        }
+
+        private string TitleText()
+        {
+            return ViewName.Replace("Act.UI.I", "").Replace("View", " view") + (ViewName == "Act.UI.ICalendarView" ? " (" + mode + ")" : "");
+        }
+
+        private Record DetailRecord(ActApplicationState state)
+        {
+            if (ViewName == "Act.UI.IContactDetailView" && state.CurrentContact != null) return state.CurrentContact.Record;
+            if (ViewName == "Act.UI.ICompanyDetailView" && state.CurrentCompany != null) return state.CurrentCompany.Record;
+            if (ViewName == "Act.UI.IGroupDetailView" && state.CurrentGroup != null) return state.CurrentGroup.Record;
+            if (ViewName == "Act.UI.IOpportunityView" && state.CurrentOpportunity != null) return state.CurrentOpportunity.Record;
+            return null;
+        }
+
+        /// <summary>The record's fields in the layout: each field's label and box at their places.</summary>
+        private void ShowFields(ActApplication app, Record detail)
+        {
+            foreach (Control c in fieldControls) { fields.Controls.Remove(c); c.Dispose(); }
+            fieldControls.Clear();
+            ActFramework fw = app.ActFramework;
+            int y = 3;
+            foreach (DataColumn c in detail.Row.Table.Columns)
+            {
+                if (c.ColumnName == "ID" || c.DataType == typeof(Guid)) continue;
+                Record rec = detail;
+                string name = c.ColumnName;
+                // The contact's fields in ACT!'s field controls, the other records' in text boxes.
+                Control box = (ViewName == "Act.UI.IContactDetailView" ? ContactDetailFields.Create(fw.Contacts, app.ApplicationState.CurrentContact, name) : null)
+                              ?? new TextBox { Text = Convert.ToString(rec.Get(name)) };
+                box.Name = name; box.Width = 300; box.Location = new System.Drawing.Point(160, y);
+                box.TextChanged += delegate { rec.Set(name, box.Text); };
+                fieldControls.Add(new Label { Text = name, AutoSize = true, Location = new System.Drawing.Point(3, y + 3) });
+                fieldControls.Add(box);
+                y += 26;
+            }
+            foreach (Control c in fieldControls) fields.Controls.Add(c);
+        }
+
+        private void Build(ActApplication app, bool loggedOn, Record detail)
+        {
+            string viewName = ViewName;
+            title = new Label { Dock = DockStyle.Top, Height = 24, Font = new System.Drawing.Font(Font, System.Drawing.FontStyle.Bold), Text = TitleText() };
+            if (!loggedOn) { Controls.Add(title); return; }
             ActApplicationState state = app.ApplicationState;
-            Record detail = null;
-            if (viewName == "Act.UI.IContactDetailView" && state.CurrentContact != null) detail = state.CurrentContact.Record;
-            if (viewName == "Act.UI.ICompanyDetailView" && state.CurrentCompany != null) detail = state.CurrentCompany.Record;
-            if (viewName == "Act.UI.IGroupDetailView" && state.CurrentGroup != null) detail = state.CurrentGroup.Record;
-            if (viewName == "Act.UI.IOpportunityView" && state.CurrentOpportunity != null) detail = state.CurrentOpportunity.Record;
             if (detail != null)
             {
-                // The record's layout, named as ACT!'s detail panel is: a free layout, each field's label and box at
-                // their places (plug-ins place their buttons on it).
-                Panel fields = new Panel { Name = "PanelDetail", Dock = DockStyle.Fill, AutoScroll = true };
-                int y = 3;
-                foreach (DataColumn c in detail.Row.Table.Columns)
-                {
-                    if (c.ColumnName == "ID" || c.DataType == typeof(Guid)) continue;
-                    Record rec = detail;
-                    string name = c.ColumnName;
-                    // The contact's fields in ACT!'s field controls, the other records' in text boxes.
-                    Control box = (viewName == "Act.UI.IContactDetailView" ? ContactDetailFields.Create(fw.Contacts, state.CurrentContact, name) : null)
-                                  ?? new TextBox { Text = Convert.ToString(rec.Get(name)) };
-                    box.Name = name; box.Width = 300; box.Location = new System.Drawing.Point(160, y);
-                    box.TextChanged += delegate { rec.Set(name, box.Text); };
-                    fields.Controls.Add(new Label { Text = name, AutoSize = true, Location = new System.Drawing.Point(3, y + 3) });
-                    fields.Controls.Add(box);
-                    y += 26;
-                }
+                // The record's layout, named as ACT!'s detail panel is: a free layout (plug-ins place their buttons on it).
+                fields = new Panel { Name = "PanelDetail", Dock = DockStyle.Fill, AutoScroll = true };
+                ShowFields(app, detail);
                 // As in ACT!: the layout above, the tabs below, a splitter between them (its name
                 // differs per view; companies and groups hold the layout in a split container).
-                Name = viewName.Replace("Act.UI.I", "");
                 TabControl tabs = new TabControl { Name = "Tabs", Dock = DockStyle.Fill };
                 tabs.TabPages.Add("notesTab", "Notes");      // named as ACT!'s tabs are
                 tabs.TabPages.Add("historyTab", "History");
@@ -82,8 +130,8 @@ namespace Act.UI
             }
             else
             {
-                DataGridView grid = new DataGridView { Name = "grid", Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false,
-                                                       SelectionMode = DataGridViewSelectionMode.FullRowSelect, AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells };
+                grid = new DataGridView { Name = viewName == "Act.UI.ICalendarView" ? "calUI" : viewName == "Act.UI.ITaskView" ? "theGrid" : "grid", Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false,
+                                          SelectionMode = DataGridViewSelectionMode.FullRowSelect, AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells };
                 grid.ContextMenu = new ContextMenu(new[] { new MenuItem("Refresh", delegate { app.RefreshView(ViewName); }), new MenuItem("Print...", delegate { app.ExecuteCommand(ActApplication.UrnPrint); }) });
                 grid.DataSource = Rows(app, viewName);
                 if (viewName == "Act.UI.IContactListView")

@@ -9,5 +9,10 @@ namespace DevExpress.XtraBars
         public int DockCol { get; set; }
         public int DockRow { get; set; }
         public BarDockStyle DockStyle { get; set; }
+        public BarCanDockStyle CanDockStyle { get; set; }
+        public System.Drawing.Point FloatLocation { get; set; }
+
+        /// <summary>The bar's items, in order.</summary>
+        public System.Collections.Generic.List<LinkPersistInfo> LinksPersistInfo { get; } = new System.Collections.Generic.List<LinkPersistInfo>();
     }
 }

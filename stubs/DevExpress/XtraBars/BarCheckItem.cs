@@ -3,5 +3,7 @@ namespace DevExpress.XtraBars
 {
     public class BarCheckItem : BarItem
     {
+        /// <summary>Where the item shows its check box, as set.</summary>
+        public CheckBoxVisibility CheckBoxVisibility { get; set; }
     }
 }

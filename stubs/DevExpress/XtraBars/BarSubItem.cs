@@ -3,5 +3,7 @@ namespace DevExpress.XtraBars
 {
     public class BarSubItem : BarItem
     {
+        /// <summary>The items of its sub menu, in order.</summary>
+        public System.Collections.Generic.List<LinkPersistInfo> LinksPersistInfo { get; } = new System.Collections.Generic.List<LinkPersistInfo>();
     }
 }

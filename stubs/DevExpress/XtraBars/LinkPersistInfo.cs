@@ -12,7 +12,22 @@ namespace DevExpress.XtraBars
             BeginGroup = beginGroup;
         }
 
+        /// <summary>An item of a bar as the designer lists it with its link settings; the item, whether a
+        /// separator goes before it, its paint style and key tip are kept.</summary>
+        public LinkPersistInfo(BarLinkUserDefines userDefines, BarItem item, string caption, bool beginGroup, bool visible, bool enabled,
+            int width, System.Drawing.Image image, BarItemPaintStyle paintStyle, string keyTip, string dropDownKeyTip)
+            : this(item, beginGroup)
+        {
+            UserDefines = userDefines;
+            PaintStyle = paintStyle;
+            KeyTip = keyTip;
+        }
+
         public BarItem Item { get; }
+
+        public BarLinkUserDefines UserDefines { get; }
+        public BarItemPaintStyle PaintStyle { get; }
+        public string KeyTip { get; }
 
         public bool BeginGroup { get; }
     }

@@ -40,6 +40,40 @@ namespace DevExpress.XtraRichEdit
         /// <summary>The document as RTF (the rich text box's Rtf).</summary>
         public string RtfText { get { return Rtf; } set { Rtf = value; } }
 
+        /// <summary>Raised when CreateNewDocument has made a new empty document.</summary>
+        public event System.EventHandler EmptyDocumentCreated;
+
+        /// <summary>Raised when a document has been loaded (LoadDocument).</summary>
+        public event System.EventHandler DocumentLoaded;
+
+        /// <summary>The document as the exporters read it.</summary>
+        public DevExpress.XtraRichEdit.Model.DocumentModel Model { get { return new DevExpress.XtraRichEdit.Model.DocumentModel(this); } }
+
+        /// <summary>The document as HTML (the HTML exporter's page of the text); set, the HTML's text
+        /// (paragraphs and line breaks as lines, tags dropped, entities decoded) becomes the document.</summary>
+        public string HtmlText
+        {
+            get { return new Export.Html.HtmlExporter(Model, new Export.HtmlDocumentExporterOptions()).Export(); }
+            set
+            {
+                string html = value ?? string.Empty;
+                var body = System.Text.RegularExpressions.Regex.Match(html, "<body[^>]*>(.*)</body>", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+                if (body.Success) html = body.Groups[1].Value;
+                html = System.Text.RegularExpressions.Regex.Replace(html, @"[\r\n]+", " ");
+                html = System.Text.RegularExpressions.Regex.Replace(html, "</p>\\s*$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+                html = System.Text.RegularExpressions.Regex.Replace(html, "</p>|<br\\s*/?>", "\n", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+                html = System.Text.RegularExpressions.Regex.Replace(html, "<[^>]*>", "");
+                Text = System.Net.WebUtility.HtmlDecode(html);
+            }
+        }
+
+        /// <summary>Clears the document to a new empty one, then raises EmptyDocumentCreated.</summary>
+        public void CreateNewDocument()
+        {
+            Clear();
+            EmptyDocumentCreated?.Invoke(this, System.EventArgs.Empty);
+        }
+
         /// <summary>The document: sections, paragraphs, styles and caret over the control's text.</summary>
         public API.Native.Document Document { get { return document ?? (document = new API.Native.Document(this)); } }
 
@@ -85,6 +119,7 @@ namespace DevExpress.XtraRichEdit
             else
                 using (var reader = new System.IO.StreamReader(stream, Options.Export.PlainText.Encoding, true, 1024, true))
                     Text = reader.ReadToEnd();
+            DocumentLoaded?.Invoke(this, System.EventArgs.Empty);
         }
 
         /// <summary>Saves to a stream: RTF as rich text, any other format as the plain text (in the plain-text export encoding).</summary>
@@ -106,6 +141,7 @@ namespace DevExpress.XtraRichEdit
                 LoadFile(fileName, System.Windows.Forms.RichTextBoxStreamType.RichText);
             else
                 Text = System.IO.File.ReadAllText(fileName);
+            DocumentLoaded?.Invoke(this, System.EventArgs.Empty);
         }
 
         /// <summary>Saves to a file: RTF as rich text, any other format as the plain text.</summary>

@@ -11,5 +11,6 @@ namespace DevExpress.XtraRichEdit
         public FieldOptions Fields { get; } = new FieldOptions();
         public ScrollbarOptions VerticalScrollbar { get; } = new ScrollbarOptions();
         public RichEditBehaviorOptions Behavior { get; } = new RichEditBehaviorOptions();
+        public PrintingOptions Printing { get; } = new PrintingOptions();
     }
 }

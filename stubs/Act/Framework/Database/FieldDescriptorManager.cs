@@ -126,6 +126,7 @@ namespace Act.Framework.Database
                     string display = d == null ? null : d["DisplayName"] as string;
                     var field = new FieldDescriptor(column, string.IsNullOrEmpty(display) ? column : display, recordType, FieldSchema.DataType(framework.Store, table, column));
                     if (d != null && !string.IsNullOrEmpty(d["Alias"] as string)) field.Alias = (string)d["Alias"];
+                    else if (recordType == RecordType.CustomEntity) field.Alias = field.DisplayName;  // a custom field's display name is also its alias
                     if (d != null && d.Table.Columns.Contains("Length") && !(d["Length"] is DBNull))
                         field.Attributes[FieldProperty.Length] = new LengthAttribute(System.Convert.ToInt32(d["Length"]));
                     if (d != null && d.Table.Columns.Contains("PickList") && !string.IsNullOrEmpty(d["PickList"] as string))

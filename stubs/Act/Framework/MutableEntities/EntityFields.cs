@@ -26,9 +26,17 @@ namespace Act.Framework.MutableEntities
             set { this[name, false] = value; }
         }
 
+        /// <summary>A field's value by name. As ACT!, a real name that is no field of the record (a display name,
+        /// say) is refused; ACT!'s TBL_TABLE.COLUMN names read as nothing here, as before.</summary>
         public object this[string name, bool isRealName]
         {
-            get { return record.Get(name); }
+            get
+            {
+                object v = record.Get(name);
+                if (v == null && isRealName && record.Row != null && !record.Row.Table.Columns.Contains(name) && !name.StartsWith("TBL_", System.StringComparison.OrdinalIgnoreCase))
+                    throw new System.ArgumentException("No field " + name + " in " + record.Table + ".", "name");
+                return v;
+            }
             set
             {
                 bool changed = !object.Equals(record.Get(name), value);

@@ -1,8 +1,12 @@
 // Stands in for Janus.Windows.ButtonBar.ButtonBar (outside code that can't be had): the type that the project's declarations name.
 namespace Janus.Windows.ButtonBar
 {
-    public class ButtonBar : System.Windows.Forms.Panel
+    public class ButtonBar : System.Windows.Forms.Panel, System.ComponentModel.ISupportInitialize
     {
+        // The designer code brackets its settings with these (CType(bar, ISupportInitialize).BeginInit()).
+        public void BeginInit() { SuspendLayout(); }
+        public void EndInit() { ResumeLayout(); }
+
         internal const int RowHeight = 24;
         private readonly ButtonBarGroupCollection groups;
         private ButtonBarGroup selectedGroup;

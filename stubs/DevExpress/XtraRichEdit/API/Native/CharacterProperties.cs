@@ -6,5 +6,7 @@ namespace DevExpress.XtraRichEdit.API.Native
         public string FontName { get; set; }
         public float? FontSize { get; set; }
         public System.Drawing.Color? ForeColor { get; set; }
+        public bool? Bold { get; set; }
+        public System.Drawing.Color? BackColor { get; set; }
     }
 }

@@ -1,4 +1,4 @@
-// Stands in for Janus.Windows.UI.CommandBars.UICommandBar: a tool bar that shows its commands (buttons,
+// Stands in for Janus.Windows.UI.CommandBars.UICommandBar: a tool bar that shows its commands (buttons, menus,
 // separators, the combo boxes and font pickers of the manager's commands of the same key); a click
 // raises the command's Click and the bar's CommandClick with the manager's command (a toggle flips its check).
 using System.Windows.Forms;
@@ -85,9 +85,31 @@ namespace Janus.Windows.UI.CommandBars
                     Items.Add(new ToolStripControlHost(command.GetUIComboBox()));
                 else if (command.CommandType == CommandType.FontPickerCommand)
                     Items.Add(new ToolStripControlHost(command.GetUIFontPicker()));
+                else if (command.Commands.Count > 0)
+                    Items.Add(Menu(new ToolStripDropDownButton(command.Text) { Name = barCommand.Key }, command));
                 else
                     Items.Add(Button(barCommand, command));
             }
+        }
+
+        /// <summary>A command with commands of its own is a menu: its commands drop down as menu items, a click on one as a button's.</summary>
+        private ToolStripDropDownItem Menu(ToolStripDropDownItem menu, UICommand command)
+        {
+            foreach (UICommand barCommand in command.Commands)
+            {
+                UICommand item = commandManager == null ? barCommand : commandManager.Resolve(barCommand);
+                if (IsSeparator(barCommand.CommandType) || IsSeparator(item.CommandType))
+                    menu.DropDownItems.Add(new ToolStripSeparator());
+                else if (item.Commands.Count > 0)
+                    menu.DropDownItems.Add(Menu(new ToolStripMenuItem(item.Text) { Name = barCommand.Key }, item));
+                else
+                {
+                    ToolStripMenuItem menuItem = new ToolStripMenuItem(item.Text, item.Image) { Name = barCommand.Key, Checked = item.IsChecked, Enabled = item.IsEnabled };
+                    menuItem.Click += delegate { Clicked(barCommand, item, menuItem); };
+                    menu.DropDownItems.Add(menuItem);
+                }
+            }
+            return menu;
         }
 
         private ToolStripButton Button(UICommand barCommand, UICommand command)
@@ -97,17 +119,19 @@ namespace Janus.Windows.UI.CommandBars
                 button.Image = command.Image;
             else if (ImageList != null && command.ImageIndex >= 0 && command.ImageIndex < ImageList.Images.Count)
                 button.Image = ImageList.Images[command.ImageIndex];
-            button.Click += delegate
-            {
-                if (commandManager != null)
-                    commandManager.RaiseCommandClick(command);
-                else if (command.CommandType == CommandType.ToggleButton)
-                    command.IsChecked = !command.IsChecked;
-                button.Checked = command.IsChecked;
-                barCommand.PerformClick();
-                if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
-            };
+            button.Click += delegate { Clicked(barCommand, command, button); };
             return button;
+        }
+
+        private void Clicked(UICommand barCommand, UICommand command, ToolStripItem item)
+        {
+            if (commandManager != null)
+                commandManager.RaiseCommandClick(command);
+            else if (command.CommandType == CommandType.ToggleButton)
+                command.IsChecked = !command.IsChecked;
+            if (item is ToolStripButton) ((ToolStripButton)item).Checked = command.IsChecked; else ((ToolStripMenuItem)item).Checked = command.IsChecked;
+            barCommand.PerformClick();
+            if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
         }
 
         public Janus.Windows.UI.OfficeColorScheme OfficeColorScheme { get; set; }

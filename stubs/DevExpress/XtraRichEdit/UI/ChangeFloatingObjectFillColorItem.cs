@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraRichEdit.UI.ChangeFloatingObjectFillColorItem (outside code that can't be had): a command item of the rich-edit control's bars, a bar button.
+namespace DevExpress.XtraRichEdit.UI
+{
+    public class ChangeFloatingObjectFillColorItem : DevExpress.XtraBars.BarButtonItem
+    {
+    }
+}

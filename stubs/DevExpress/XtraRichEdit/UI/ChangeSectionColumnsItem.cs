@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraRichEdit.UI.ChangeSectionColumnsItem (outside code that can't be had): a command item of the rich-edit control's bars, a bar item with a sub menu.
+namespace DevExpress.XtraRichEdit.UI
+{
+    public class ChangeSectionColumnsItem : DevExpress.XtraBars.BarSubItem
+    {
+    }
+}

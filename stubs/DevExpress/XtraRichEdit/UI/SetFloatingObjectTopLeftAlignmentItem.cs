@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraRichEdit.UI.SetFloatingObjectTopLeftAlignmentItem (outside code that can't be had): a command item of the rich-edit control's bars, a bar button.
+namespace DevExpress.XtraRichEdit.UI
+{
+    public class SetFloatingObjectTopLeftAlignmentItem : DevExpress.XtraBars.BarButtonItem
+    {
+    }
+}

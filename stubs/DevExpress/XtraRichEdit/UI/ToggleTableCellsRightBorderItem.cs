@@ -1,0 +1,7 @@
+// Stands in for DevExpress.XtraRichEdit.UI.ToggleTableCellsRightBorderItem (outside code that can't be had): a command item of the rich-edit control's bars, a check item.
+namespace DevExpress.XtraRichEdit.UI
+{
+    public class ToggleTableCellsRightBorderItem : DevExpress.XtraBars.BarCheckItem
+    {
+    }
+}

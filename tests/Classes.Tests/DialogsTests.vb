@@ -1,0 +1,164 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports Gallanex.Common.Classes
+
+''' <summary>
+''' The dialogs of Classes as the built program opens them, over a working copy of the sample data: each is shown
+''' modally, so a hand (a UI timer) works the windows that open, as a user would.
+''' </summary>
+Public Class DialogsTests
+
+    Private Shared Function LogOn() As Act.UI.ActApplication
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Return App
+    End Function
+
+    Private Shared Function NewPreferences(ByVal App As Act.UI.ActApplication) As Preferences_Impact
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "dialogs-" & Guid.NewGuid().ToString("N")) & "\"
+        Return New Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+    End Function
+
+    ''' <summary>Runs Work while a UI timer hands each visible window (other than the host) to Act, answers and keeps
+    ''' the messages shown, and after 40 seconds closes what is left open.</summary>
+    Private Shared Sub WithHand(ByVal Work As Action, ByVal Act As Action(Of Form), ByVal Messages As List(Of String))
+        Dim Hand As New Timer With {.Interval = 150}
+        Dim Busy As Boolean = False
+        Dim Deadline As Date = Now.AddSeconds(40)
+        AddHandler Hand.Tick, Sub()
+                                  If Busy Then Exit Sub
+                                  Busy = True
+                                  Try
+                                      For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                          If Not F.Visible OrElse TypeOf F Is Act.UI.ActApplication Then Continue For
+                                          If Now > Deadline Then
+                                              F.Close()
+                                          ElseIf F.GetType().FullName.Contains("MessageBox") Then
+                                              Messages.Add(String.Join(" ", F.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(Fi) Fi.FieldType Is GetType(String)).Select(Function(Fi) CStr(Fi.GetValue(F)))))
+                                              F.DialogResult = DialogResult.OK
+                                          Else
+                                              Act(F)
+                                          End If
+                                      Next
+                                  Finally
+                                      Busy = False
+                                  End Try
+                              End Sub
+        Hand.Start()
+        Try
+            Work()
+        Finally
+            Hand.Stop()
+        End Try
+    End Sub
+
+    Private Shared Sub ClickLink(ByVal Link As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Link, {New LinkLabelLinkClickedEventArgs(Nothing)})
+    End Sub
+
+    ''' <summary>
+    ''' The settings window's Manage Table opens the table define window (OpenDefineEntityGallanex); its Create New
+    ''' Table link asks for a name and adds the table to the database, listed in the window and shown in the navigation.
+    ''' </summary>
+    <Fact>
+    Sub DefineWindowCreatesTheTableNamed()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Preferences As Preferences_Impact = NewPreferences(App)
+            Dim Messages As New List(Of String)
+            Dim Clicked As Boolean = False
+            Dim Listed As String = Nothing
+            WithHand(Sub() CustomSubEntity.OpenDefineEntityGallanex(App, App.ActFramework, Nothing, Nothing, Nothing, Preferences),
+                     Sub(F)
+                         If F.Name = "frmNewTableName" Then
+                             F.Controls.Find("txtDisplayName", True)(0).Text = "Projects"
+                             CType(F.Controls.Find("uiBtnSave", True)(0), Button).PerformClick()
+                         ElseIf TypeOf F Is frmEntityDefine AndAlso Not Clicked Then
+                             Clicked = True
+                             F.BeginInvoke(New Action(Sub() ClickLink(CType(F.Controls.Find("llCreateNewTable", True)(0), LinkLabel))))
+                         ElseIf TypeOf F Is frmEntityDefine AndAlso Messages.Count > 0 Then
+                             Listed = F.Controls.Find("uicboCustomTables", True)(0).Text
+                             F.Close()
+                         End If
+                     End Sub, Messages)
+
+            Assert.Contains(Messages, Function(M) M.Contains("Table created!"))
+            Assert.NotNull(CustomSubEntity.GetCustomEntityDescriptor(App.ActFramework, "Projects"))
+            Assert.Equal("Projects", Listed)
+            Assert.Equal("TRUE", Preferences.GetValue(Preferences.CurrentDatabaseName & ".NavBarSwitch.act-ui://com.act/application/menu/view/Projects"))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opened on a table (as OpenCustomEntityManager opens it on the first one), the define window's Create New Field
+    ''' adds the field the wizard names to the table, and its Interface Options save the table's new display name to
+    ''' the database and its tab setting to the custom views.
+    ''' </summary>
+    <Fact>
+    Sub DefineWindowAddsAFieldAndSavesTheTablesOptions()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Assert.NotNull(CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Dim Preferences As Preferences_Impact = NewPreferences(App)
+            Dim Messages As New List(Of String)
+            Dim Stage As Integer = 0
+            WithHand(Sub() CustomSubEntity.OpenDefineEntityGallanex(App, App.ActFramework, "PROJECTS", Nothing, Nothing, Preferences),
+                     Sub(F)
+                         If F.Name = "frmSubEntityFieldsGallanex" Then
+                             F.Controls.Find("txtFieldName", True)(0).Text = "Budget"
+                             Stage = 2
+                             CType(F.Controls.Find("uiBtnFinish", True)(0), Button).PerformClick()
+                         ElseIf F.Name = "frmEntityDefineInterfaceOptions" Then
+                             F.Controls.Find("txtDisplayName", True)(0).Text = "Customer Projects"
+                             CType(F.Controls.Find("uichkTab", True)(0), CheckBox).Checked = False
+                             Stage = 4
+                             CType(F.Controls.Find("uibtnSave", True)(0), Button).PerformClick()
+                         ElseIf TypeOf F Is frmEntityDefine Then
+                             Select Case Stage
+                                 Case 0, 2
+                                     Stage += 1
+                                     Dim Link As String = If(Stage = 1, "llCreateNewField", "llInterfaceOptions")
+                                     F.BeginInvoke(New Action(Sub() ClickLink(CType(F.Controls.Find(Link, True)(0), LinkLabel))))
+                                 Case 4
+                                     F.Close()
+                             End Select
+                         End If
+                     End Sub, Messages)
+
+            Assert.Empty(Messages)
+            Assert.NotNull(CustomSubEntity.GetFieldDescriptorByAlias(App.ActFramework, "Budget", "PROJECTS"))
+            Assert.Equal("Customer Projects", CustomSubEntity.GetCustomEntityDescriptor(App.ActFramework, "PROJECTS").DisplayName)
+            Dim Row As DataRow = Preferences.GetSubEntitiesDataSet(App.ActFramework).Tables("CustomViews").Select("Name = 'PROJECTS'")(0)
+            Assert.False(CBool(Row("Tab")))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The contact entity's name set in the settings window renames ACT!'s contact menus and views
+    ''' (RenameCONTACTMenuAndView), and putting the original back restores ACT!'s captions.
+    ''' </summary>
+    <Fact>
+    Sub RenamingTheContactEntityRenamesItsMenusAndBack()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Menus = App.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection
+            ACTAPPFunctions.RenameCONTACTMenuAndView("Client", App, False)
+            Assert.Equal("Client &List", Menus.Item("act-ui://com.act/application/menu/view/contactlist").Text)
+            ACTAPPFunctions.RenameCONTACTMenuAndView("Client", App, True)
+            Assert.Equal("Contact &List", Menus.Item("act-ui://com.act/application/menu/view/contactlist").Text)
+            Assert.Equal("&Contacts", Menus.Item("act-ui://com.act/application/menu/contact").Text)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,226 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' What ImpactforACT adds behind its licence check, as the host's start joins it (ActHost.exe in an application domain
+''' of its own, as in ImpactTests): its own views in place of the host's lists, its detail tabs, its menus and its
+''' navigation groups, its custom tables' menus.
+''' </summary>
+Public Class LicensedViewsTests
+
+    ''' <summary>The views, windows and activities the hand noted.</summary>
+    Private Shared Function Run(ByVal Mode As String, ByVal Job As String) As String()()
+        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Dim Hand As LicensedHand = CType(Domain.CreateInstanceAndUnwrap(GetType(LicensedHand).Assembly.FullName, GetType(LicensedHand).FullName), LicensedHand)
+            Hand.Arm(Mode, Job)
+            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Host.SampleCopy(), "Alex Reed"}))
+            Program.SetApartmentState(Threading.ApartmentState.STA)
+            Program.Start()
+            Assert.True(Program.Join(90000), "the host did not close")
+            Assert.Null(Hand.Failure)
+            Return {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray()}
+        Finally
+            AppDomain.Unload(Domain)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' In the Demo mode, with the plug-in's views switched on: each host view shows the plug-in's view in it (the lists
+    ''' bind their filter panels' pick lists as they are made: the host stays open), the detail views its activities tab;
+    ''' File › Import into custom tables opens the import wizard; Schedule › Call, Meeting and To-Do each schedule one
+    ''' activity of their type.
+    ''' </summary>
+    <Fact>
+    Public Sub LicensedViewsReplaceHostViewsAndMenusOpenTheirWindows()
+        Dim Noted As String()() = Run("Demo", "views")
+        Assert.Equal({"ContactList:usrViewContactList", "CompanyList:usrViewCompanyList", "GroupList:usrViewGroupList",
+                      "Calendar:UsrViewCalendar", "TaskList:UsrViewTaskList", "Reports:usrViewReports",
+                      "ContactDetail:usrTaskListTabControlContactDetails", "CompanyDetail:UsrViewTaskListCompanyDetails",
+                      "GroupDetail:UsrViewTaskListGroupDetails"}, Noted(0))
+        Assert.Equal({"frmImporter"}, Noted(1))
+        Assert.Equal({"Call", "Meeting", "To-do"}, Noted(2))
+    End Sub
+
+    ''' <summary>
+    ''' In the Full mode a custom table of contacts (switched on) joins the Contacts menu with its New, Modify and Delete
+    ''' items and the View menu with its list; the list item and New each open the table's view.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomTableJoinsContactsAndViewMenus()
+        Dim Noted As String()() = Run("Full", "custom")
+        Assert.Equal({"New Projects", "Modify Projects", "Delete Projects", "Toolkit Projects List:PROJECTS", "New Projects:PROJECTS"}, Noted(0))
+    End Sub
+
+    ''' <summary>
+    ''' In the Full mode the plug-in adds its navigation groups; Histories, Notes and Relationships each open the generic
+    ''' view of their table, and Impact - Start Here! runs the welcome wizard, then the settings window.
+    ''' </summary>
+    <Fact>
+    Public Sub NavigationGroupsOpenTheirViews()
+        Dim Noted As String()() = Run("Full", "navigation")
+        Assert.Equal({"Histories:Histories", "Notes:Notes", "CONTACT_CONTACT:Relationships", "CreateNewView:"}, Noted(0))
+        Assert.Equal({"frmWelcomeWizard", "frmAboutImpact"}, Noted(1))
+    End Sub
+
+End Class
+
+''' <summary>
+''' A user's hand in the host's application domain. Once the host is logged on (its trial nag closed), it goes behind the
+''' licence check: the plug-in's mode is set as a licensed start sets it and the plug-in does what that start does
+''' (its menus, its view handlers, its preferences read again); the preferences it switches on are set back after.
+''' </summary>
+Public Class LicensedHand
+    Inherits MarshalByRefObject
+
+    Public Failure As String
+    Public Shown As New List(Of String)
+    Public Windows As New List(Of String)
+    Public Scheduled As New List(Of String)
+    Private Mode, Job As String
+    Private Started As Boolean
+
+    Public Sub Arm(ByVal Mode As String, ByVal Job As String)
+        Me.Mode = Mode
+        Me.Job = Job
+        Dim Worker As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+        Worker.Start()
+    End Sub
+
+    Private Sub Watch()
+        Dim Until As Date = Now.AddSeconds(80)
+        While Now < Until
+            Threading.Thread.Sleep(200)
+            Try
+                Dim App As Act.UI.ActApplication = Nothing
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If Not F.Visible Then Continue For
+                    Dim Name As String = F.GetType().FullName
+                    If TypeOf F Is Act.UI.ActApplication Then
+                        App = CType(F, Act.UI.ActApplication)
+                    ElseIf Name.Contains("MessageBox") Then
+                        F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.No))
+                    ElseIf Not Started OrElse Name.Contains("frmAiError") Then
+                        ' the trial's nag window; the AI plug-in's report of the view shown again
+                        F.BeginInvoke(New Action(AddressOf F.Close))
+                    End If
+                Next
+                If Not Started AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.CurrentView IsNot Nothing Then
+                    Started = True
+                    App.BeginInvoke(New Action(Sub() Use(App)))
+                End If
+            Catch ex As InvalidOperationException
+                ' the forms changed while they were read: the next round reads them again
+            End Try
+        End While
+    End Sub
+
+    Private Sub Use(ByVal App As Act.UI.ActApplication)
+        ' The windows the plug-in opens modally are noted and closed.
+        Dim Closer As New Timer With {.Interval = 200}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If F.Visible AndAlso F.TopLevel AndAlso F.GetType().FullName.StartsWith("Gallanex.Common") Then
+                                            Windows.Add(F.GetType().Name)
+                                            F.Close()
+                                        End If
+                                    Next
+                                End Sub
+        Dim Restore As New List(Of Action)
+        Try
+            ' The plug-in finds the navigation bar on its timer's first tick after the logon.
+            Host.Pump(1500)
+            Dim Logon As [Delegate] = CType(GetType(Act.UI.ActApplication).GetField("AfterLogon", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(App), [Delegate])
+            Dim Plugin As Object = Logon.GetInvocationList().Select(Function(D) D.Target).First(Function(O) TypeOf O Is Gallanex.UI.Impact.ImpactforACT)
+            Dim T As Type = Plugin.GetType()
+            Dim Member = Function(Name As String) T.GetMember(Name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic).First()
+            Dim Value = Function(Name As String) CType(Member(Name), FieldInfo).GetValue(Plugin)
+            Dim Invoke = Sub(Name As String, Args() As Object) CType(Member(Name), MethodInfo).Invoke(Plugin, Args)
+            Dim Mode As FieldInfo = CType(Member("ProductMode"), FieldInfo)
+            Mode.SetValue(Plugin, [Enum].Parse(Mode.FieldType, Me.Mode))
+            Closer.Start()
+            If Job = "views" Then
+                Invoke("AddMenus", Nothing)
+                Invoke("AddhandlersToolkit", Nothing)
+                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
+                Dim Switch = Sub(P As Object, Key As String)
+                                 Dim Was As String = CStr(P.GetValue(Key))
+                                 P.SetValue(Key, "TRUE")
+                                 Restore.Add(Sub() P.SetValue(Key, Was))
+                             End Sub
+                For Each V As String In {"IContactListView", "ICompanyListView", "IGroupListView", "ICalendarView", "ITaskView", "IReportListView"}
+                    Switch(Preferences, Preferences.CurrentDatabaseName & ".MasterSwitch.Act.UI." & V)
+                Next
+                For Each P As String In {"PreferencesContactList", "PreferencesCompanyList", "PreferencesGroupList"}
+                    Switch(Value(P), "CurrentView.EnhanceActitityTab")
+                Next
+                Dim Views As New Dictionary(Of String, Tuple(Of Action, String)) From {
+                    {"ContactList", Tuple.Create(Of Action, String)(AddressOf App.UIContactManager.ShowListView, "usrViewContactList")},
+                    {"CompanyList", Tuple.Create(Of Action, String)(AddressOf App.UICompanyManager.ShowListView, "usrViewCompanyList")},
+                    {"GroupList", Tuple.Create(Of Action, String)(AddressOf App.UIGroupManager.ShowListView, "usrViewGroupList")},
+                    {"Calendar", Tuple.Create(Of Action, String)(Sub() App.UIActivityManager.ShowCalendarDay(""), "UsrViewCalendar")},
+                    {"TaskList", Tuple.Create(Of Action, String)(AddressOf App.UIActivityManager.DefaultView, "UsrViewTaskList")},
+                    {"Reports", Tuple.Create(Of Action, String)(AddressOf App.UIReportManager.ShowView, "usrViewReports")},
+                    {"ContactDetail", Tuple.Create(Of Action, String)(AddressOf App.UIContactManager.ShowDetailView, "usrTaskListTabControlContactDetails")},
+                    {"CompanyDetail", Tuple.Create(Of Action, String)(AddressOf App.UICompanyManager.ShowDetailView, "UsrViewTaskListCompanyDetails")},
+                    {"GroupDetail", Tuple.Create(Of Action, String)(AddressOf App.UIGroupManager.ShowDetailView, "UsrViewTaskListGroupDetails")}}
+                For Each V In Views
+                    V.Value.Item1.Invoke()
+                    Host.Pump(300)
+                    Dim Own As Control = Host.Find(App, V.Value.Item2)
+                    If Own IsNot Nothing AndAlso Not Own.IsDisposed Then Shown.Add(V.Key & ":" & Own.Name)
+                Next
+                Host.MenuItem(App, "act-ui://com.act/application/menu/file/ImportIntoCustomTables").PerformClick()
+                Host.Pump(500)
+                Dim Activities = Function() App.ActFramework.Activities.GetActivitiesForContact(App.ApplicationState.CurrentContact).Cast(Of Act.Framework.Activities.Activity)()
+                Dim Before = Activities().Select(Function(A) A.ActivityId).ToList()
+                For Each Item As String In {"call", "meeting", "todo"}
+                    Host.MenuItem(App, "act-ui://com.act/application/menu/schedule/" & Item).PerformClick()
+                    Scheduled.AddRange(Activities().Where(Function(A) Not Before.Contains(A.ActivityId)).Select(Function(A) A.Type.Name))
+                    Before = Activities().Select(Function(A) A.ActivityId).ToList()
+                Next
+            ElseIf Job = "custom" Then
+                Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
+                Invoke("PreferencesSaved", Nothing)
+                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
+                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS"
+                Dim Was As String = CStr(Preferences.GetValue(Key))
+                Preferences.SetValue(Key, "TRUE")
+                Restore.Add(Sub() Preferences.SetValue(Key, Was))
+                Invoke("CustomViewsUpdateUI", Nothing)
+                Dim Table As ToolStripMenuItem = Host.MenuItem(App, "act-ui://com.act/application/menu/contact/PROJECTS")
+                Shown.AddRange(Table.DropDownItems.Cast(Of ToolStripItem).Select(Function(I) I.Text))
+                For Each Item As ToolStripMenuItem In {Host.MenuItem(App, "act-ui://com.act/application/menu/view/PROJECTS"), CType(Table.DropDownItems(0), ToolStripMenuItem)}
+                    Item.PerformClick()
+                    Host.Pump(300)
+                    Dim View As Gallanex.UI.Impact.frmViewGeneric = CType(Value("CurrentfrmViewGeneric"), Gallanex.UI.Impact.frmViewGeneric)
+                    Shown.Add(Item.Text & ":" & If(View IsNot Nothing AndAlso View.Visible AndAlso View.Parent Is App, View.EntityName, ""))
+                    If View IsNot Nothing Then View.Hide()
+                Next
+            Else
+                Invoke("PreferencesSaved", Nothing)
+                Dim Bar As Object = Value("_UltraExplorerBar")
+                For Each Group As Object In CType(Bar.Groups, IEnumerable).Cast(Of Object)().Where(Function(G) TypeOf G.Tag Is Gallanex.Common.Classes.Objects.ObjectNamed).ToList()
+                    ' The plug-in's GroupClick handler, as the bar raises it for the group's button (the stand-in host's own
+                    ' handler, joined first, reads every group's tag as a command's URN and fails on the plug-in's groups).
+                    Invoke("ImpactNavBar_GroupClick", {Bar, Activator.CreateInstance(Bar.GetType().Assembly.GetType("Infragistics.Win.UltraWinExplorerBar.GroupEventArgs"), Group)})
+                    Host.Pump(300)
+                    Dim View As Gallanex.UI.Impact.frmViewGeneric = CType(Value("CurrentfrmViewGeneric"), Gallanex.UI.Impact.frmViewGeneric)
+                    Shown.Add(CStr(Group.Key).Substring(CStr(Group.Key).LastIndexOf("/") + 1) & ":" & If(View IsNot Nothing AndAlso View.Visible AndAlso View.Parent Is App, View.EntityName, ""))
+                    If View IsNot Nothing Then View.Hide()
+                Next
+            End If
+        Catch ex As Exception
+            Failure = ex.ToString()
+        Finally
+            Closer.Stop()
+            For Each R As Action In Restore
+                R()
+            Next
+        End Try
+        App.BeginInvoke(New Action(AddressOf App.Close))
+    End Sub
+
+End Class
