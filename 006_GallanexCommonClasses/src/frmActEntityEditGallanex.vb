@@ -1005,7 +1005,7 @@ Partial Public Class frmActEntityEditGallanex
 
             Dim cControl As System.Windows.Forms.Control
             'Next bind all controls
-            For Each cControl In Me.Controls
+            For Each cControl In Me.Controls.Cast(Of Control).ToArray()
                 BindControl(cControl)
             Next
             For Each cControl In Me.Controls
@@ -1322,7 +1322,7 @@ Partial Public Class frmActEntityEditGallanex
             ' parent skips its whole subtree.
             If cControl.HasChildren Then
                 Dim ControlSub As System.Windows.Forms.Control
-                For Each ControlSub In cControl.Controls
+                For Each ControlSub In cControl.Controls.Cast(Of Control).ToArray()
                     BindControl(ControlSub)
                 Next
             End If

@@ -138,9 +138,11 @@ namespace Gallanex.UI.Designer
         }
 
         /// <summary>
-        /// The default data-entry layout of the entity: the entity form's controls, saved to
-        /// <paramref name="fileName"/> when <paramref name="lAutoSave"/>; with
-        /// <paramref name="lAutoClose"/> the designer closes once the layout is written.
+        /// The default data-entry layout of the entity: one control per field of the entity, each made
+        /// from the existing-fields toolbox's tool for it, with a label of the field's name before it,
+        /// in columns as high as <paramref name="cForm"/>; saved to <paramref name="fileName"/> when
+        /// <paramref name="lAutoSave"/>; with <paramref name="lAutoClose"/> the designer closes once the
+        /// layout is written.
         /// </summary>
         private void FileCreateFromEntity(Form cForm, string fileName, ActFramework framework, string entityName,
             CustomEntityDescriptor entityDescriptor, bool lAutoSave, bool lAutoClose)
@@ -153,9 +155,35 @@ namespace Gallanex.UI.Designer
             Form root = (Form)designerHost.RootComponent;
             root.Text = entityName;
             root.ClientSize = cForm.ClientSize;
-            foreach (Control control in cForm.Controls)
-                CopyIntoDesigner(designerHost, control, root);
             AddTabForNewHost(fileName != null ? Path.GetFileNameWithoutExtension(fileName) : entityName, host);
+
+            // The toolbox now points at the new document: its tools are the entity's fields.
+            myToolboxExistingField.ToolboxType = ToolboxType.ACTAvailableFieldToolTypes;
+            myToolboxExistingField.AddToolboxItemsACTFields(framework, entityName);
+            System.Drawing.Design.ToolboxItem labelTool = new System.Drawing.Design.ToolboxItem(typeof(Gallanex.Common.Classes.CustomControls.LabelGallanex));
+            int left = 10, top = 10, right = 0;
+            foreach (System.Drawing.Design.ToolboxItem tool in myToolboxExistingField.Items)
+            {
+                object field = tool.Properties["ACTField"];
+                if (field == null) continue;
+                Control label = (Control)labelTool.CreateComponents(designerHost)[0];
+                Control control = (Control)tool.CreateComponents(designerHost)[0];
+                TypeDescriptor.GetProperties(control)["ACTField"].SetValue(control, field);
+                label.Text = tool.DisplayName;
+                label.SetBounds(left, top, 120, control.Height);
+                control.SetBounds(left + 125, top, 200, control.Height);
+                root.Controls.Add(label);
+                root.Controls.Add(control);
+                right = Math.Max(right, control.Right);
+                top += control.Height + 6;
+                if (top + control.Height > root.ClientSize.Height - 10)
+                {
+                    left += 345;
+                    top = 10;
+                }
+            }
+            if (right + 10 > root.ClientSize.Width)
+                root.ClientSize = new System.Drawing.Size(right + 10, root.ClientSize.Height);
             if (lAutoSave && fileName != null)
             {
                 ((BasicHostLoader)host.HostSurface.Loader).Save(false);

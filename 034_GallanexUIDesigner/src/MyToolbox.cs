@@ -1097,13 +1097,14 @@ namespace Gallanex.UI.Designer
 
 
                 // The entity name is matched with exact, case-sensitive strings. Any name that
-                // does not match "CONTACT" or "PRODUCT_SERVICE", including "COMPANY", "GROUP" and
+                // does not match "CONTACT", "CONTACT_NEW" or "PRODUCT_SERVICE", including "COMPANY", "GROUP" and
                 // "OPPORTUNITY", ends up either in the empty branch or in the custom-entity
                 // branch.
                 switch (entityname)
                 {
                     #region Contacts
                     case "CONTACT":
+                    case "CONTACT_NEW":
 
                         foreach (Act.Framework.Contacts.ContactFieldDescriptor cFD in HostFramework.Contacts.GetContactFieldDescriptors())
                         {
@@ -1288,6 +1289,9 @@ namespace Gallanex.UI.Designer
                     case "COMPANY":
                     case "GROUP":
                     case "OPPORTUNITY":
+                    case "COMPANY_NEW":
+                    case "GROUP_NEW":
+                    case "OPPORTUNITY_NEW":
 
                         break;
                     #endregion

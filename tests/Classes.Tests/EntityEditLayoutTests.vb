@@ -24,6 +24,7 @@ Public Class EntityEditLayoutTests
             symlink("Contact_New", Path.Combine(Toolkit, "CONTACT_NEW"))
 
             Dim Messages As New List(Of String)
+            Dim Bound As New List(Of String)
             Dim Handled As New HashSet(Of Form)
             Dim Deadline As Date = Now.AddSeconds(60)
             Dim Hand As New Timer With {.Interval = 150}
@@ -34,6 +35,7 @@ Public Class EntityEditLayoutTests
                                               Messages.Add(String.Join(" ", F.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(Fi) Fi.FieldType Is GetType(String)).Select(Function(Fi) CStr(Fi.GetValue(F)))))
                                               F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.OK))
                                           ElseIf TypeOf F Is frmActEntityEditGallanex OrElse Now > Deadline Then
+                                              If TypeOf F Is frmActEntityEditGallanex Then Bound.AddRange(BoundFields(F))
                                               F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.Cancel))
                                           End If
                                       Next
@@ -48,8 +50,22 @@ Public Class EntityEditLayoutTests
             ' The designer's note is the only message: no "Could not load the custom layout".
             Assert.StartsWith("A default data-entry form was created.", Messages.Single())
             Assert.True(IO.File.Exists(Path.Combine(Toolkit, "Contact_New", "Basic Data Entry.dly")))
+            ' The layout holds a control for each of the contact's fields: the form shows one bound to the name.
+            Dim Name As Act.Framework.Contacts.ContactFieldDescriptor = App.ActFramework.Contacts.GetContactFieldDescriptor("FullName")
+            Assert.Contains(If(Name.Alias, Name.DisplayName), Bound)
         End Using
     End Sub
+
+    ''' <summary>The ACT! fields of the visible controls on <paramref name="Parent"/>, at any depth.</summary>
+    Private Shared Function BoundFields(ByVal Parent As Control) As List(Of String)
+        Dim Fields As New List(Of String)
+        For Each C As Control In Parent.Controls
+            Dim Field As System.ComponentModel.PropertyDescriptor = System.ComponentModel.TypeDescriptor.GetProperties(C)("ACTField")
+            If Field IsNot Nothing AndAlso C.Visible Then Fields.Add(CStr(Field.GetValue(C)))
+            Fields.AddRange(BoundFields(C))
+        Next
+        Return Fields
+    End Function
 
     <Runtime.InteropServices.DllImport("libc")>
     Private Shared Function symlink(ByVal Target As String, ByVal LinkPath As String) As Integer

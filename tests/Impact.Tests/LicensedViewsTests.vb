@@ -37,7 +37,7 @@ Public Class LicensedViewsTests
     Public Sub LicensedViewsReplaceHostViewsAndMenusOpenTheirWindows()
         Dim Noted As String()() = Run("Demo", "views")
         Assert.Equal({"ContactList:usrViewContactList", "CompanyList:usrViewCompanyList", "GroupList:usrViewGroupList",
-                      "Calendar:UsrViewCalendar", "TaskList:UsrViewTaskList", "Reports:usrViewReports",
+                      "Calendar:UsrViewCalendar", "TaskList:UsrViewTaskList", "Reports:usrViewReports", "OpportunityList:UsrViewOpportunityList",
                       "ContactDetail:usrTaskListTabControlContactDetails", "CompanyDetail:UsrViewTaskListCompanyDetails",
                       "GroupDetail:UsrViewTaskListGroupDetails"}, Noted(0))
         Assert.Equal({"frmImporter"}, Noted(1))
@@ -150,7 +150,7 @@ Public Class LicensedHand
                                  P.SetValue(Key, "TRUE")
                                  Restore.Add(Sub() P.SetValue(Key, Was))
                              End Sub
-                For Each V As String In {"IContactListView", "ICompanyListView", "IGroupListView", "ICalendarView", "ITaskView", "IReportListView"}
+                For Each V As String In {"IContactListView", "ICompanyListView", "IGroupListView", "ICalendarView", "ITaskView", "IReportListView", "IOpportunityView"}
                     Switch(Preferences, Preferences.CurrentDatabaseName & ".MasterSwitch.Act.UI." & V)
                 Next
                 For Each P As String In {"PreferencesContactList", "PreferencesCompanyList", "PreferencesGroupList"}
@@ -163,6 +163,7 @@ Public Class LicensedHand
                     {"Calendar", Tuple.Create(Of Action, String)(Sub() App.UIActivityManager.ShowCalendarDay(""), "UsrViewCalendar")},
                     {"TaskList", Tuple.Create(Of Action, String)(AddressOf App.UIActivityManager.DefaultView, "UsrViewTaskList")},
                     {"Reports", Tuple.Create(Of Action, String)(AddressOf App.UIReportManager.ShowView, "usrViewReports")},
+                    {"OpportunityList", Tuple.Create(Of Action, String)(AddressOf App.UIOpportunityManager.ShowListView, "UsrViewOpportunityList")},
                     {"ContactDetail", Tuple.Create(Of Action, String)(AddressOf App.UIContactManager.ShowDetailView, "usrTaskListTabControlContactDetails")},
                     {"CompanyDetail", Tuple.Create(Of Action, String)(AddressOf App.UICompanyManager.ShowDetailView, "UsrViewTaskListCompanyDetails")},
                     {"GroupDetail", Tuple.Create(Of Action, String)(AddressOf App.UIGroupManager.ShowDetailView, "UsrViewTaskListGroupDetails")}}

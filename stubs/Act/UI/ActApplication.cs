@@ -265,8 +265,8 @@ namespace Act.UI
             { "Company List Toolbar", "Act.UI.ICompanyListView" },
             { "Group Detail Toolbar", "Act.UI.IGroupDetailView" },
             { "Group List Toolbar", "Act.UI.IGroupListView" },
-            { "Opportunity Detail Toolbar", "Act.UI.IOpportunityView" },
-            { "Opportunity List Toolbar", "Act.UI.IOpportunityListView" },
+            { "Opportunity Detail Toolbar", "Act.UI.IOpportunityDetailView" },
+            { "Opportunity List Toolbar", "Act.UI.IOpportunityView" },
         };
 
         private bool ShownInCurrentView(CommandBar bar)

@@ -64,7 +64,7 @@ namespace Act.UI
             if (ViewName == "Act.UI.IContactDetailView" && state.CurrentContact != null) return state.CurrentContact.Record;
             if (ViewName == "Act.UI.ICompanyDetailView" && state.CurrentCompany != null) return state.CurrentCompany.Record;
             if (ViewName == "Act.UI.IGroupDetailView" && state.CurrentGroup != null) return state.CurrentGroup.Record;
-            if (ViewName == "Act.UI.IOpportunityView" && state.CurrentOpportunity != null) return state.CurrentOpportunity.Record;
+            if (ViewName == "Act.UI.IOpportunityDetailView" && state.CurrentOpportunity != null) return state.CurrentOpportunity.Record;
             return null;
         }
 
@@ -109,9 +109,10 @@ namespace Act.UI
                 tabs.TabPages.Add("notesTab", "Notes");      // named as ACT!'s tabs are
                 tabs.TabPages.Add("historyTab", "History");
                 tabs.TabPages.Add("activitiesTab", "Activities");
+                if (viewName != "Act.UI.IOpportunityDetailView") tabs.TabPages.Add("opportunityTab", "Opportunities");
                 // The history tab's own toolbar (plug-ins add their buttons to it).
                 tabs.TabPages["historyTab"].Controls.Add(new ToolStrip { Name = "toolStrip1", Dock = DockStyle.Top });
-                Splitter split = new Splitter { Name = viewName == "Act.UI.IContactDetailView" ? "Split" : viewName == "Act.UI.IOpportunityView" ? "splitter" : "splitter1", Dock = DockStyle.Top };
+                Splitter split = new Splitter { Name = viewName == "Act.UI.IContactDetailView" ? "Split" : viewName == "Act.UI.IOpportunityDetailView" ? "splitter" : "splitter1", Dock = DockStyle.Top };
                 Controls.Add(tabs);
                 Controls.Add(split);
                 if (viewName == "Act.UI.ICompanyDetailView" || viewName == "Act.UI.IGroupDetailView")
@@ -130,7 +131,7 @@ namespace Act.UI
             }
             else
             {
-                grid = new DataGridView { Name = viewName == "Act.UI.ICalendarView" ? "calUI" : viewName == "Act.UI.ITaskView" ? "theGrid" : "grid", Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false,
+                grid = new DataGridView { Name = viewName == "Act.UI.ICalendarView" ? "calUI" : viewName == "Act.UI.ITaskView" ? "theGrid" : viewName == "Act.UI.IOpportunityView" ? "oppGrid" : "grid", Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false,
                                           SelectionMode = DataGridViewSelectionMode.FullRowSelect, AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells };
                 grid.ContextMenu = new ContextMenu(new[] { new MenuItem("Refresh", delegate { app.RefreshView(ViewName); }), new MenuItem("Print...", delegate { app.ExecuteCommand(ActApplication.UrnPrint); }) });
                 grid.DataSource = Rows(app, viewName);
@@ -157,7 +158,7 @@ namespace Act.UI
                     break;
                 case "Act.UI.ICompanyListView": t = fw.Store.Table("Company").Copy(); break;
                 case "Act.UI.IGroupListView": t = fw.Store.Table("Group").Copy(); break;
-                case "Act.UI.IOpportunityListView": t = fw.Store.Table("Opportunity").Copy(); break;
+                case "Act.UI.IOpportunityView": t = fw.Store.Table("Opportunity").Copy(); break;
                 case "Act.UI.ICalendarView":
                 case "Act.UI.ITaskView":
                     t = new DataTable();
