@@ -106,7 +106,7 @@ Public Class ACTData
         Activities = 120
         Companies = 121
         Notes = 122
-        CustomEntity = 123
+        CustomEntity = tCustomSubEntity ' the custom table of the plug-in's view (the view binds its records under this name)
         Custom = 124
         Histories = 125
         SubEntity = 126
@@ -155,7 +155,7 @@ Public Class ACTData
         CompanyInfo = 169
         GroupInfo = 170
         blank = 171
-        DataSubEntities = 172
+        DataSubEntities = tCustomSubEntity ' the custom table of the plug-in's view (SubItemNew reads this name)
         Files = 173
         Users = 174
         ACTCompany = 175

@@ -1048,7 +1048,7 @@ Public Class frmSubEntityItemEditGallanex
         Try
             If BindingsControlsCompleted Then Exit Sub
             BindingsControlsCompleted = True
-            For Each oControl As Control In Me.Controls
+            For Each oControl As Control In Me.Controls.Cast(Of Control).ToArray()
                 BindControl(oControl)
             Next
         Catch ex As Exception
@@ -1165,7 +1165,7 @@ Public Class frmSubEntityItemEditGallanex
             ' Recursion covers nested containers, and the ACTField wiring above applies at every
             ' level.
             If cControl.HasChildren Then
-                For Each oControl As Control In cControl.Controls
+                For Each oControl As Control In cControl.Controls.Cast(Of Control).ToArray()
                     BindControl(oControl)
                 Next
             End If

@@ -397,7 +397,7 @@ Partial Public Class usrViewGeneric
                             Case Else
                                 If Not frmSubEntityItemEditGallanex Is Nothing Then
                                 Else
-                                    frmSubEntityItemEditGallanex = New frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.DataSubEntities, EntityViewMode, EntityTabMode, Me.EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Me.Preferences, PreferencesEntity.PreferenceFolderShared & Me.CurrentDetailsLayoutFileName)
+                                    frmSubEntityItemEditGallanex = New frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, EntityViewMode, EntityTabMode, Me.EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Me.Preferences, PreferencesEntity.PreferenceFolderShared & Me.CurrentDetailsLayoutFileName)
                                 End If
                                 ' EventAddNew is a shared event, so subscribing ties this
                                 ' control to the class. The handler is attached only for this

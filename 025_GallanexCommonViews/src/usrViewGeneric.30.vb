@@ -233,7 +233,7 @@ Partial Public Class usrViewGeneric
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("CREATE_DATE", "Created Date"))
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("EDIT_DATE", "Edit Date"))
 
-                    Case ACTTableName.Companies
+                    Case ACTTableName.Companies, ACTTableName.Company
                         For Each DBField As CompanyFieldDescriptor In HostFramework.Companies.GetFieldDescriptors()
                             ' DBDateTime, UtcAware, DBDate and DBTime fields all count as date
                             ' fields. Every other field type is left out of the date filter.
@@ -261,7 +261,7 @@ Partial Public Class usrViewGeneric
                         Next
 
 
-                    Case ACTTableName.Contacts
+                    Case ACTTableName.Contacts, ACTTableName.Contact
 
                         For Each DBField As ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors()
                             If (DBField.ACTFieldType = Act.Framework.Database.FieldDataType.DBDateTime Or _
@@ -299,7 +299,7 @@ Partial Public Class usrViewGeneric
                             End If
                         Next
 
-                    Case ACTTableName.Groups
+                    Case ACTTableName.Groups, ACTTableName.Group
 
                         For Each DBField As GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors()
                             If (DBField.ACTFieldType = Act.Framework.Database.FieldDataType.DBDateTime Or _
@@ -318,7 +318,7 @@ Partial Public Class usrViewGeneric
                             End If
                         Next
 
-                    Case ACTTableName.Opportunities
+                    Case ACTTableName.Opportunities, ACTTableName.Opportunity
 
                         For Each DBField As MutableEntityFieldDescriptor In HostFramework.Opportunities.GetFieldDescriptors()
                             If (DBField.ACTFieldType = Act.Framework.Database.FieldDataType.DBDateTime Or _

@@ -369,17 +369,17 @@ Partial Public Class usrViewGeneric
                         Else
                             Gallanex.Common.Classes.Contacts.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                         End If
-                    Case ACTTableName.Relationships
+                    Case ACTTableName.Relationships, ACTTableName.tCon_x_Con
                         Gallanex.Common.Classes.Relationships.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                     Case ACTTableName.Companies, ACTTableName.Company
                         Gallanex.Common.Classes.Companies.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.CustomSubEntity
+                    Case ACTTableName.CustomSubEntity, ACTTableName.tCustomSubEntity
                         Gallanex.Common.Classes.CustomSubEntity.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, EntityManager, True)
                     Case ACTTableName.Groups, ACTTableName.Group
                         Gallanex.Common.Classes.Groups.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.History
+                    Case ACTTableName.History, ACTTableName.tHistory
                         Gallanex.Common.Classes.Histories.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
-                    Case ACTTableName.Notes, ACTTableName.Note
+                    Case ACTTableName.Notes, ACTTableName.Note, ACTTableName.tNote
                         Gallanex.Common.Classes.Notes.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)
                     Case ACTTableName.Opportunities, ACTTableName.Opportunity
                         Gallanex.Common.Classes.Opportunities.AddColumnsForDefaultLayout(HostFramework, usrGridExGeneric.GridEX, True)

@@ -205,9 +205,9 @@ Partial Public Class usrViewGeneric
     Private CancelRefresh As Boolean
     ''' <summary>
     ''' ArrayList stores Object, so every read needs a cast, and a wrong element type only fails at
-    ''' run time. Until a list is created the field is Nothing, and reading Count on it throws.
+    ''' run time.
     ''' </summary>
-    Private TagModeList As ArrayList
+    Private TagModeList As New ArrayList
     Private EditingActive As Boolean
     ''' <summary>
     ''' If this RichTextBox is created but never added to a Controls collection, disposing the view
@@ -274,11 +274,11 @@ Partial Public Class usrViewGeneric
 
     'These Enable the Individual Filters(RULES) to be set up based on a Field Data Type
     Private _CurrentGridEXColumn As Janus.Windows.GridEX.GridEXColumn
-    Private dsColorsRule As Rules
-    Private dsDateRange As Rules
+    Private dsColorsRule As New Rules
+    Private dsDateRange As New Rules
     Private dsAvailableUsers As Rules
 
-    Friend dsQueries As Rules
+    Friend dsQueries As New Rules
 
 
     Friend odsTypesEditForms As Rules

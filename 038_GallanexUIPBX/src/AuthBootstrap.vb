@@ -26,6 +26,7 @@ Public Module AuthBootstrap
             ' The folder sits under the user's roaming AppData and is created on first save.
             If Not Directory.Exists(AppFolder) Then Directory.CreateDirectory(AppFolder)
             Dim data = System.Text.Encoding.UTF8.GetBytes(refresh)
+            File.WriteAllBytes(RefreshFile, System.Security.Cryptography.ProtectedData.Protect(data, Entropy, System.Security.Cryptography.DataProtectionScope.CurrentUser))
         Catch ex As Exception
             Debug.WriteLine("[WARN] SaveRefreshToken failed: " & ex.Message)
         End Try
@@ -37,6 +38,7 @@ Public Module AuthBootstrap
             ' sign-in.
             If Not File.Exists(RefreshFile) Then Return Nothing
             Dim bytes = File.ReadAllBytes(RefreshFile)
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(bytes, Entropy, System.Security.Cryptography.DataProtectionScope.CurrentUser))
         Catch ex As Exception
             Debug.WriteLine("[WARN] LoadRefreshToken failed: " & ex.Message)
             ' Any read failure counts as no stored token rather than stopping startup.

@@ -33,14 +33,14 @@ Public Class ColorRulesTests
         Dim Framework As Act.Framework.ActFramework = LogOn()
         Dim Rules As DataTable = RulesTable()
         Gallanex.Common.Classes.ColorRules.AddDefaultRules.ContactTable(Rules, Framework)
-        Assert.Equal("City = New York", Assert.Single(Rules.Rows.Cast(Of DataRow)())("Key"))
+        Assert.Equal({"City = New York", "Zip Code is Empty", "CA California Contacts"}, Rules.Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("Key"))))
 
         Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
         Framework.Fields.Delete(New Act.Framework.Database.FieldDescriptor("BUSINESS_CITY", "City", Act.Framework.RecordType.Contact, Act.Framework.Database.FieldDataType.Character))
         Framework.Database.UnlockDatabase()
         Rules.Clear()
         Gallanex.Common.Classes.ColorRules.AddDefaultRules.ContactTable(Rules, Framework)
-        Assert.Equal(0, Rules.Rows.Count)
+        Assert.Equal({"Zip Code is Empty", "CA California Contacts"}, Rules.Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("Key"))))
     End Sub
 
 End Class

@@ -66,7 +66,7 @@ Public Class DetailHand
                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If Not F.Visible Then Continue For
                     If F.GetType().FullName.Contains("frmNagRegistration") Then
-                        F.BeginInvoke(New Action(AddressOf F.Close))
+                        F.BeginInvoke(New Action(Sub() Host.CloseNag(F)))
                     ElseIf F.GetType().FullName.Contains("frmAiError") Then
                         ' the AI plug-in's report of the view shown again (it reads the former view's splitter)
                         F.BeginInvoke(New Action(AddressOf F.Close))

@@ -38,6 +38,51 @@ Public Class ImpactTests
     End Sub
 
     ''' <summary>
+    ''' The trial's nag window, closed as it is, registers the trial with My Record's name and e-mail (read by their
+    ''' ACT! real names, TBL_CONTACT.BUSINESS_EMAIL ...; the registration stand-in's answer is not read): the settings
+    ''' window then shows My Record's e-mail as the registration e-mail. The trial records beside the test host are
+    ''' put back after.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsWindowShowsMyRecordsEmail()
+        Dim Records As String() = {"RegistrationDataHost.xml", "RegistrationAIHost.xml"}.Select(Function(F) Path.Combine(Application.StartupPath, "Plugins", "Gallanex Computing", F)).ToArray()
+        Dim Kept As Byte()() = Records.Select(Function(F) If(File.Exists(F), File.ReadAllBytes(F), Nothing)).ToArray()
+        ' A new install's trial record, not yet registered.
+        File.Delete(Records(0))
+        Dim Service As New RegistrationService.WebRegistrationService()
+        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Try
+                Service.Start()
+            Catch ex As Exception
+                ' the port is taken by another start's stand-in, which answers as this one does
+            End Try
+            Dim Hand As HostHand = CType(Domain.CreateInstanceAndUnwrap(GetType(HostHand).Assembly.FullName, GetType(HostHand).FullName), HostHand)
+            Hand.Register = True
+            Hand.Label = "lblemail"
+            Hand.Arm("act-ui://com.act/application/menu/tools/IMPMenu", "frmAboutImpact")
+            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Host.SampleCopy(), "Alex Reed"}))
+            Program.SetApartmentState(Threading.ApartmentState.STA)
+            Program.Start()
+            Assert.True(Program.Join(90000), "the host did not close")
+            Assert.Equal("alex@example.com", Hand.LabelText)
+            ' A registered trial, not a licence: the record keeps no serial number.
+            Dim Record As New DataSet()
+            Record.ReadXml(Records(0))
+            Assert.Equal("", Record.Tables(0).Rows(0)("SerialNumber"))
+        Finally
+            AppDomain.Unload(Domain)
+            Try
+                Service.Dispose()
+            Catch ex As Exception
+            End Try
+            For I As Integer = 0 To Records.Length - 1
+                If Kept(I) Is Nothing Then File.Delete(Records(I)) Else File.WriteAllBytes(Records(I), Kept(I))
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The settings window's Administrator Panel, made as its button makes it, lists the database's users (each in
     ''' the Designer mode until an administrator changes it); its users grid takes its columns from its layout.
     ''' </summary>
@@ -161,6 +206,11 @@ Public Class HostHand
     Public Urn As String
     Public Clicked As Boolean
     Public Seen As Boolean
+    ''' <summary>Set: the nag window is closed as it is, which registers the trial (else it is left unregistered).</summary>
+    Public Register As Boolean
+    ''' <summary>Set: the text of this control of the window is noted in LabelText.</summary>
+    Public Label As String
+    Public LabelText As String
     Private Closing As Boolean
 
     Public Sub Arm(ByVal Urn As String, ByVal Window As String)
@@ -180,12 +230,13 @@ Public Class HostHand
                     If Not F.Visible Then Continue For
                     Dim Name As String = F.GetType().FullName
                     If Name.Contains("frmNagRegistration") Then
-                        F.BeginInvoke(New Action(AddressOf F.Close))
+                        F.BeginInvoke(New Action(Sub() If Register Then F.Close() Else Host.CloseNag(F)))
                     ElseIf Name.Contains("MessageBox") Then
                         F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.No))
                     ElseIf Name.Contains(Window) Then
                         Seen = True
                         WindowOpen = True
+                        If Label IsNot Nothing AndAlso LabelText Is Nothing Then LabelText = CStr(F.Invoke(New Func(Of String)(Function() Host.Find(F, Label).Text)))
                         F.BeginInvoke(New Action(AddressOf F.Close))
                     ElseIf TypeOf F Is Act.UI.ActApplication Then
                         App = CType(F, Act.UI.ActApplication)

@@ -55,6 +55,17 @@ Public Class LicensedViewsTests
     End Sub
 
     ''' <summary>
+    ''' In the Full mode, Contacts › New <table> opens the table's view and its item window; a name typed in the window's
+    ''' first field, the window closed: it asks to save (Yes), and the table has one record more.
+    ''' </summary>
+    <Fact>
+    Public Sub NewOnCustomTableOpensItsItemWindowAndSavesTheRecord()
+        Dim Noted As String()() = Run("Full", "customnew")
+        Assert.Contains("frmSubEntityItemEditGallanex", Noted(1))
+        Assert.Equal({"1"}, Noted(2))
+    End Sub
+
+    ''' <summary>
     ''' In the Full mode the plug-in adds its navigation groups; Histories, Notes and Relationships each open the generic
     ''' view of their table, and Impact - Start Here! runs the welcome wizard, then the settings window.
     ''' </summary>
@@ -81,6 +92,7 @@ Public Class LicensedHand
     Public Scheduled As New List(Of String)
     Private Mode, Job As String
     Private Started As Boolean
+    Private Answer As DialogResult = DialogResult.No
 
     Public Sub Arm(ByVal Mode As String, ByVal Job As String)
         Me.Mode = Mode
@@ -101,7 +113,9 @@ Public Class LicensedHand
                     If TypeOf F Is Act.UI.ActApplication Then
                         App = CType(F, Act.UI.ActApplication)
                     ElseIf Name.Contains("MessageBox") Then
-                        F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.No))
+                        F.BeginInvoke(New Action(Sub() F.DialogResult = Answer))
+                    ElseIf Not Started AndAlso Name.Contains("frmNagRegistration") Then
+                        F.BeginInvoke(New Action(Sub() Host.CloseNag(F)))
                     ElseIf Not Started OrElse Name.Contains("frmAiError") Then
                         ' the trial's nag window; the AI plug-in's report of the view shown again
                         F.BeginInvoke(New Action(AddressOf F.Close))
@@ -200,6 +214,29 @@ Public Class LicensedHand
                     Shown.Add(Item.Text & ":" & If(View IsNot Nothing AndAlso View.Visible AndAlso View.Parent Is App, View.EntityName, ""))
                     If View IsNot Nothing Then View.Hide()
                 Next
+            ElseIf Job = "customnew" Then
+                ' A table named as its folder's case-insensitive lookups name it ("Projects"): see the README.
+                Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "Projects", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
+                Invoke("PreferencesSaved", Nothing)
+                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
+                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_Projects"
+                Dim Was As String = CStr(Preferences.GetValue(Key))
+                Preferences.SetValue(Key, "TRUE")
+                Restore.Add(Sub() Preferences.SetValue(Key, Was))
+                Invoke("CustomViewsUpdateUI", Nothing)
+                Dim Records = Function() Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(App.ActFramework, "Projects").GetCustomEntities(Nothing, Nothing).Count
+                Dim Before As Integer = Records()
+                Closer.Stop()
+                Host.OnWindows("frmSubEntityItemEditGallanex", New Action(Of Form)(Sub(F)
+                                                                                      Windows.Add(F.GetType().Name)
+                                                                                      F.Controls.Find("TextBoxGallanex1", True).First().Text = "Apollo"
+                                                                                      F.Close()
+                                                                                  End Sub))
+                Answer = DialogResult.Yes
+                Host.MenuItem(App, "act-ui://com.act/application/menu/contact/Projects/New:Projects").PerformClick()
+                Answer = DialogResult.No
+                Closer.Start()
+                Scheduled.Add(CStr(Records() - Before))
             Else
                 Invoke("PreferencesSaved", Nothing)
                 Dim Bar As Object = Value("_UltraExplorerBar")

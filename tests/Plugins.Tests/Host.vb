@@ -30,6 +30,16 @@ Friend Module Host
         Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Computing\" & PluginType.Assembly.GetName().Name & "\"
     End Function
 
+    ''' <summary>
+    ''' The user closes the trial's nag window leaving the trial unregistered: the e-mail it fills from My Record is
+    ''' cleared first (closed with an e-mail, it registers the trial with the registration service), so it asks
+    ''' whether to use My Record instead (Gallanex AI's nag window is closed as it is).
+    ''' </summary>
+    Sub CloseNag(ByVal Nag As Form)
+        If Nag.GetType().Name = "frmNagRegistration" Then Find(Nag, "txtemail").Text = ""
+        Nag.Close()
+    End Sub
+
     Function MenuItem(ByVal App As Act.UI.ActApplication, ByVal Urn As String) As ToolStripMenuItem
         Return MenuItem(App.MainMenuStrip.Items, Urn)
     End Function

@@ -7,7 +7,7 @@ Imports Xunit
 ''' </summary>
 Public Class PluginJobsTests
 
-    Private Shared ReadOnly Nag() As Object = {"frmNagRegistration", New Action(Of Form)(Sub(F) F.Close()), "MessageBox", DialogResult.No}
+    Private Shared ReadOnly Nag() As Object = {"frmNagRegistration", New Action(Of Form)(AddressOf Host.CloseNag), "MessageBox", DialogResult.No}
 
     Private Shared Function Histories(ByVal Data As String) As List(Of Act.Framework.Histories.History)
         Dim Fw As New Act.Framework.ActFramework

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>SmartNotes: sticky notes on ACT! records, behind its registration (a trial in its days counts as in use).</summary>
 Public Class SmartNotesTests
 
-    Private Shared ReadOnly Nag() As Object = {"frmNagRegistration", New Action(Of Form)(Sub(F) F.Close()), "MessageBox", DialogResult.No}
+    Private Shared ReadOnly Nag() As Object = {"frmNagRegistration", New Action(Of Form)(AddressOf Host.CloseNag), "MessageBox", DialogResult.No}
 
     ''' <summary>The plug-in's OnUnLoad leaves its handlers of Shared events in place (ACT! loads it once a process): an earlier test's plug-in must not act in this one.</summary>
     Private Shared Sub ForgetEarlierPlugins()

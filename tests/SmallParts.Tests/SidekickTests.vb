@@ -45,6 +45,40 @@ Public Class SidekickTests
     End Sub
 
     <Fact>
+    Public Sub ClickingANavigatorButtonSwitchesTheView()
+        Dim Data As String = Host.SampleCopy()
+        Dim Prefs As Preferences_StandAlone = Preferences()
+        Prefs.SetValue("AutoLogon", "")
+        Prefs.SetValue("LastPadFile", Data)
+        Prefs.SetValue("StartupViewName", "Contacts")
+        Dim Steps As Timer = Host.OnWindows("frmLogin", CType(Sub(F As Form)
+                                                                 CType(F, Gallanex.Sidekick.frmLogin).UserName = "Alex Reed"
+                                                                 CType(Host.Find(F, "btnOK"), Button).PerformClick()
+                                                             End Sub, Action(Of Form)))
+        Dim Main As New Gallanex.Sidekick.frmSidekick
+        Main.Show()
+        Host.Pump(4000)
+        Steps.Stop()
+
+        ' The navigator docks at the left of the views, its Groups button selects the groups list.
+        Dim Navigator As Control = Host.Find(Main, "uipNavigator")
+        Assert.Equal(DockStyle.Left, Navigator.Dock)
+        Assert.True(Navigator.Visible)
+        Dim Groups As Button = AllControls(Navigator).OfType(Of Button)().First(Function(B) B.Text = "Groups")
+        Groups.PerformClick()
+        Host.Pump(1000)
+        Dim Shown As Control = Host.Find(Main, "pnlViewContainer").Controls(0)
+        Assert.Equal("usrViewGroups", Shown.Name)
+        Assert.True(Main.PointToClient(Shown.PointToScreen(Point.Empty)).X >= Navigator.Right)
+        Main.Close()
+        File.Delete(Data)
+    End Sub
+
+    Private Shared Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(AllControls(C)))
+    End Function
+
+    <Fact>
     Public Sub AnUnknownSavedUserGetsTheLogOnWindowAndTheWelcomePanelListsTheDatabase()
         Dim Data As String = Host.SampleCopy()
         Dim Prefs As Preferences_StandAlone = Preferences()

@@ -1,4 +1,5 @@
 using System;
+using System.ComponentModel;
 using System.ComponentModel.Design;
 using System.ComponentModel.Design.Serialization;
 using System.Windows.Forms;
@@ -10,7 +11,7 @@ namespace Gallanex.UI.Designer.Host
 {
     /// <summary>
     /// Makes the design surfaces of the shell; the services added here are shared by all of them.
-    /// Keeps the property grid on the active surface's selection.
+    /// Keeps the property grid and the quick properties on the active surface's selection.
     /// </summary>
     public class HostSurfaceManager : DesignSurfaceManager
     {
@@ -50,7 +51,7 @@ namespace Gallanex.UI.Designer.Host
                 surface.BeginLoad(loader, true);
             else
                 surface.BeginLoad(rootType);
-            return Activate(surface);
+            return Activate(surface, entityName);
         }
 
         /// <summary>A document loaded from the form layout file <paramref name="fileName"/>.</summary>
@@ -60,10 +61,10 @@ namespace Gallanex.UI.Designer.Host
                 throw new ArgumentNullException("fileName");
             HostSurface surface = (HostSurface)CreateDesignSurface(ServiceContainer);
             surface.BeginLoad(new BasicHostLoader(fileName), true);
-            return Activate(surface);
+            return Activate(surface, entityName);
         }
 
-        private HostControl Activate(HostSurface surface)
+        private HostControl Activate(HostSurface surface, string entityName)
         {
             if (surface.LoadErrors != null && surface.LoadErrors.Count > 0)
             {
@@ -74,8 +75,32 @@ namespace Gallanex.UI.Designer.Host
                 }
             }
             HostControl hostControl = new HostControl(surface);
+            IDesignerHost host = hostControl.DesignerHost;
+            ((IComponentChangeService)surface.GetService(typeof(IComponentChangeService))).ComponentAdded +=
+                (sender, e) => TakeToolboxField(host, e.Component, entityName);
             ActiveDesignSurface = surface;
             return hostControl;
+        }
+
+        /// <summary>
+        /// A control made from a tool of the designer's toolboxes takes what MyToolbox put on the root
+        /// form's Tag when the tool was pressed: as its ACTField (a custom-table attachment: as its
+        /// ACTCustomTable), with the document's entity as its EntityName where it has none. The Tag is
+        /// cleared, so that only the control made from that tool takes it.
+        /// </summary>
+        private static void TakeToolboxField(IDesignerHost host, IComponent component, string entityName)
+        {
+            Form root = host.RootComponent as Form;
+            if (root == null || !(root.Tag is string)) return;
+            string field = (string)root.Tag;
+            root.Tag = null;
+            PropertyDescriptorCollection properties = TypeDescriptor.GetProperties(component);
+            PropertyDescriptor target = properties["ACTField"] ?? properties["ACTCustomTable"];
+            if (target == null || target.IsReadOnly) return;
+            target.SetValue(component, field);
+            PropertyDescriptor entity = properties["EntityName"];
+            if (entity != null && !entity.IsReadOnly && string.IsNullOrEmpty(entity.GetValue(component) as string))
+                entity.SetValue(component, entityName);
         }
 
         private void OnActiveDesignSurfaceChanged(object sender, ActiveDesignSurfaceChangedEventArgs e)
@@ -97,6 +122,8 @@ namespace Gallanex.UI.Designer.Host
             object[] arr = new object[items.Count];
             items.CopyTo(arr, 0);
             grid.SelectedObjects = arr;
+            QuickProperties quick = (QuickProperties)GetService(typeof(QuickProperties));
+            if (quick != null) quick.comps = arr;
         }
     }
 }

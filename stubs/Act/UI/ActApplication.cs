@@ -22,7 +22,9 @@ namespace Act.UI
         // ACT!'s branding bar across the top of the window, found by its name.
         private readonly TableLayoutPanel brandingBar = new TableLayoutPanel { Name = "brandingTablePanel", Dock = DockStyle.Top, Height = 40, ColumnCount = 1 };
         private readonly List<ToolStrip> toolBars = new List<ToolStrip>();
-        private readonly StatusStrip status = new StatusStrip();
+        // ACT!'s status bar, found by its name: a panel for the database and user, and the centre panel
+        // that views write their own line to.
+        private readonly StatusBar status = new StatusBar { Name = "statusBar", ShowPanels = true };
         internal CalendarViewMode CalendarMode = CalendarViewMode.Day;
         // The views shown in this session, one per view name: as in ACT!, a view is kept (with what plug-ins added to it) until logoff.
         private readonly Dictionary<string, ActView> views = new Dictionary<string, ActView>();
@@ -131,6 +133,8 @@ namespace Act.UI
                 new[] { "file", "&File", "print:Print...", "printcurrentwindow:Print Current Screen...", "printselected:Print Selected...", "exit:E&xit" },
                 new[] { "edit", "&Edit" },
                 new[] { "contact", "&Contacts" },
+                new[] { "group", "&Groups", "company:&Companies" },
+                new[] { "opportunity", "&Opportunities" },
                 new[] { "view", "&View", "contacts:Contacts", "contactlist:Contact List", "companies:Companies", "groups:Groups", "opportunities:Opportunity List", "calendarday:Daily Calendar", "calendarweek:Weekly Calendar", "calendarmonth:Monthly Calendar", "tasklist:Task List", "home:Home", "dashboard:Dashboard" },
                 new[] { "lookup", "&Lookup", "allcontacts:All Contacts", "advanced:Advanced Query..." },
                 new[] { "schedule", "&Schedule", "call:Call...", "meeting:Meeting...", "todo:To-Do..." },
@@ -175,6 +179,8 @@ namespace Act.UI
             Controls.Add(navBar);
             brandingBar.Controls.Add(new Label { Name = "brandingLabel", Text = "ACT!", AutoSize = true });
             Controls.Add(brandingBar);
+            status.Panels.Add(new StatusBarPanel { AutoSize = StatusBarPanelAutoSize.Contents });
+            status.Panels.Add(new StatusBarPanel { AutoSize = StatusBarPanelAutoSize.Spring });
             Controls.Add(status);
             Controls.Add(menu);
             MainMenuStrip = menu;
@@ -289,11 +295,11 @@ namespace Act.UI
             }
         }
 
-        /// <summary>Runs the command registered for a URN (nothing when none is).</summary>
+        /// <summary>Runs the command registered for a URN (nothing when none is, or when it was registered without a handler).</summary>
         public void ExecuteCommand(string urn)
         {
             CommandHandler h;
-            if (commands.TryGetValue(urn, out h)) h(urn);
+            if (commands.TryGetValue(urn, out h) && h != null) h(urn);
         }
 
         public void RegisterCommand(string urn, CommandHandler handler, RegisterType type) { commands[urn] = handler; }
@@ -338,8 +344,7 @@ namespace Act.UI
             ApplicationState.CurrentOpportunity = First(ActFramework.Opportunities.GetAll());
             SetContactLookup(null);
             ApplicationState.CurrentContact = ActFramework.Contacts.GetMyRecord();
-            status.Items.Clear();
-            status.Items.Add("Database: " + ActFramework.CurrentDatabase + "   User: " + ActFramework.CurrentUser.Name);
+            status.Panels[0].Text = "Database: " + ActFramework.CurrentDatabase + "   User: " + ActFramework.CurrentUser.Name;
             // Each plug-in's handler runs on its own: one that fails is reported, as the host does for OnLoad.
             if (AfterLogon != null)
                 foreach (EventHandler handler in AfterLogon.GetInvocationList())

@@ -26,24 +26,34 @@ namespace Act.Framework.MutableEntities
             set { this[name, false] = value; }
         }
 
-        /// <summary>A field's value by name. As ACT!, a real name that is no field of the record (a display name,
-        /// say) is refused; ACT!'s TBL_TABLE.COLUMN names read as nothing here, as before.</summary>
+        /// <summary>A field's value by name. A real name is the field's column or, as ACT! names it, TBL_TABLE.COLUMN
+        /// (TBL_CONTACT.BUSINESS_EMAIL): both give the same field. As ACT!, a real name that is no field of the record
+        /// (a display name, say, or a field of another table) is refused.</summary>
         public object this[string name, bool isRealName]
         {
             get
             {
-                object v = record.Get(name);
-                if (v == null && isRealName && record.Row != null && !record.Row.Table.Columns.Contains(name) && !name.StartsWith("TBL_", System.StringComparison.OrdinalIgnoreCase))
+                string column = isRealName ? Column(name) : name;
+                object v = record.Get(column);
+                if (v == null && isRealName && record.Row != null && !record.Row.Table.Columns.Contains(column))
                     throw new System.ArgumentException("No field " + name + " in " + record.Table + ".", "name");
                 return v;
             }
             set
             {
-                bool changed = !object.Equals(record.Get(name), value);
-                record.Set(name, value);
+                string column = isRealName ? Column(name) : name;
+                bool changed = !object.Equals(record.Get(column), value);
+                record.Set(column, value);
                 Handlers h;
                 if (changed && handlers.TryGetValue(Key, out h) && h.Value != null) h.Value(name);
             }
+        }
+
+        /// <summary>The column a real name gives: TBL_TABLE.COLUMN of the record's table is its COLUMN; other names as given.</summary>
+        private string Column(string realName)
+        {
+            string prefix = FieldSchema.TableName(record.Table) + ".";
+            return realName != null && realName.StartsWith(prefix, System.StringComparison.OrdinalIgnoreCase) ? realName.Substring(prefix.Length) : realName;
         }
 
         /// <summary>What FieldChanged runs: the name of the field that changed.</summary>

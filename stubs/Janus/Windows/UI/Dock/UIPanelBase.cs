@@ -81,6 +81,18 @@ namespace Janus.Windows.UI.Dock
             set { closed = value; Visible = !value; }
         }
 
+        /// <summary>Whether the panel is to be shown: Visible as last set, whatever its parent's state.</summary>
+        internal bool Shown { get; private set; } = true;
+
+        /// <summary>A panel hidden or shown again in a group shows or hides its place there.</summary>
+        protected override void SetVisibleCore(bool value)
+        {
+            Shown = value;
+            base.SetVisibleCore(value);
+            if (parentGroup != null)
+                parentGroup.ArrangeNavigator();
+        }
+
         public Janus.Windows.UI.InheritableBoolean CaptionVisible { get; set; }
 
         /// <summary>The key of the panel's image in the manager's image list.</summary>

@@ -23,7 +23,7 @@ namespace Janus.Windows.UI.Dock
             {
                 item.ParentGroup = group;
                 item.PanelManager = group.PanelManager;
-                group.Controls.Add(item);
+                group.PanelAdded(item);
             }
             else
             {
@@ -47,6 +47,8 @@ namespace Janus.Windows.UI.Dock
                 item.ParentGroup = null;
             if (item.Parent != null)
                 item.Parent.Controls.Remove(item);
+            if (group != null)
+                group.PanelRemoved(item);
         }
     }
 }

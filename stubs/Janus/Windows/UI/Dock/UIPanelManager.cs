@@ -3,9 +3,57 @@ namespace Janus.Windows.UI.Dock
 {
     public class UIPanelManager : System.ComponentModel.Component, System.ComponentModel.ISupportInitialize
     {
-        /// <summary>The designer brackets its settings with these; the manager applies each setting as it is made.</summary>
+        /// <summary>The designer brackets its settings with these; when they end, the manager docks its navigator groups.</summary>
         public void BeginInit() { }
-        public void EndInit() { }
+        public void EndInit() { DockPanels(); }
+
+        /// <summary>
+        /// Docks each top-level group in the Outlook-navigator style as the designer's panel info says: its side
+        /// of the container, its width (left, right) or height (top, bottom), and whether it shows (never while
+        /// Closed); the group then lays out its panels. Other panels keep the place the designer gives them:
+        /// docked by their info, the calendar's schedule left its view (its info's sides disagree with the
+        /// designer's placement there).
+        /// </summary>
+        private void DockPanels()
+        {
+            foreach (UIPanelBase panel in panels)
+            {
+                object[] info;
+                if (!panelInfo.TryGetValue(panel.Id, out info) || System.Array.IndexOf(info, PanelGroupStyle.OutlookNavigator) < 0)
+                    continue;
+                int side = System.Array.FindIndex(info, o => o is PanelDockStyle);
+                int size = System.Array.FindIndex(info, o => o is System.Drawing.Size);
+                if (side >= 0 && size >= 0)
+                {
+                    PanelDockStyle dockStyle = (PanelDockStyle)info[side];
+                    System.Drawing.Size extent = (System.Drawing.Size)info[size];
+                    panel.DockStyle = dockStyle;
+                    if (dockStyle == PanelDockStyle.Left || dockStyle == PanelDockStyle.Right)
+                        panel.Width = extent.Width;
+                    else if (dockStyle == PanelDockStyle.Top || dockStyle == PanelDockStyle.Bottom)
+                        panel.Height = extent.Height;
+                    panel.Visible = (bool)info[info.Length - 1] && !panel.Closed;
+                    KeepBehindFill(panel);
+                }
+                UIPanelGroup group = panel as UIPanelGroup;
+                if (group != null)
+                    group.ArrangeNavigator();
+            }
+        }
+
+        /// <summary>A docked panel takes its edge before the container's filling controls, which get what is left.</summary>
+        private static void KeepBehindFill(UIPanelBase panel)
+        {
+            System.Windows.Forms.Control container = panel.Parent;
+            if (container == null || panel.Dock == System.Windows.Forms.DockStyle.Fill)
+                return;
+            int fill = -1;
+            foreach (System.Windows.Forms.Control control in container.Controls)
+                if (control != panel && control.Dock == System.Windows.Forms.DockStyle.Fill)
+                    fill = System.Math.Max(fill, container.Controls.GetChildIndex(control));
+            if (fill > container.Controls.GetChildIndex(panel))
+                container.Controls.SetChildIndex(panel, fill);
+        }
 
         public event System.EventHandler<Janus.Windows.UI.Dock.PanelActionEventArgs> PanelDockStateChanged;
 
