@@ -1,4 +1,3 @@
-Imports System.Net
 Imports System.Net.Http
 Imports System.Net.Http.Headers
 Imports System.Text
@@ -6,13 +5,12 @@ Imports System.Threading
 Imports Newtonsoft.Json
 
 ''' <summary>
-''' The GoTo sign-in AuthBootstrap uses (written: no folder holds it): the interactive Authorization Code
-''' flow over a loopback redirect, as SimpleGotoAuth does, on the port given, and the refresh of a stored
-''' refresh token. Both exchange at the token endpoint with the client id and secret as Basic credentials.
+''' The GoTo sign-in AuthBootstrap uses (written: no folder holds it): SimpleGotoAuth's interactive
+''' Authorization Code flow, and the refresh of a stored refresh token at the same token endpoint, with the
+''' client id and secret as Basic credentials.
 ''' </summary>
 Public Class GotoAuthCodeBroker
 
-    Private Const AuthorizeUrl As String = "https://authentication.logmeininc.com/oauth/authorize"
     Private Const TokenUrl As String = "https://authentication.logmeininc.com/oauth/token"
 
     Public Event Info(message As String)
@@ -27,63 +25,16 @@ Public Class GotoAuthCodeBroker
     End Class
 
     ''' <summary>
-    ''' Opens the authorize page in the browser, waits up to three minutes for the redirect to
-    ''' http://127.0.0.1:{redirectPort}/callback/ (listened on listenPort: the same port) and exchanges its code.
+    ''' The interactive sign-in: SimpleGotoAuth's flow (its loopback redirect is port 53123, the port AuthBootstrap
+    ''' passes as redirectPort and listenPort), its token handed on as the broker's.
     ''' </summary>
     Public Async Function AcquireTokensAsync(clientId As String, clientSecret As String, scopes As String(),
                                              redirectPort As String, listenPort As Integer,
                                              Optional cancel As CancellationToken = Nothing) As Task(Of TokenResponse)
-        Dim redirectUri = "http://127.0.0.1:" & redirectPort & "/callback/"
-        Dim scope = If(scopes Is Nothing, "", String.Join(" ", scopes))
-        Dim authUrl = $"{AuthorizeUrl}?response_type=code&client_id={Uri.EscapeDataString(clientId)}&redirect_uri={Uri.EscapeDataString(redirectUri)}"
-        If scope.Length > 0 Then authUrl &= $"&scope={Uri.EscapeDataString(scope)}"
-
-        Using listener As New HttpListener()
-            listener.Prefixes.Add("http://127.0.0.1:" & listenPort & "/callback/")
-            listener.Start()
-            Try
-                RaiseEvent AuthorizationUrlReady(authUrl)
-                Try
-                    Process.Start(authUrl)
-                Catch ex As Exception
-                    RaiseEvent Warning("Could not open the browser; open the authorization URL by hand.")
-                End Try
-
-                RaiseEvent Info("Waiting for the sign-in redirect on " & redirectUri)
-                Dim contextTask = listener.GetContextAsync()
-                Dim completed = Await Task.WhenAny(contextTask, Task.Delay(TimeSpan.FromMinutes(3), cancel)).ConfigureAwait(False)
-                If completed IsNot contextTask Then
-                    RaiseEvent [Error]("Authorization timed out.")
-                    Throw New TimeoutException("Authorization timed out.")
-                End If
-
-                Dim ctx = contextTask.Result
-                Dim code = ctx.Request.QueryString("code")
-                Dim page = Encoding.UTF8.GetBytes("<html><body>Authorization complete. You can close this window.</body></html>")
-                ctx.Response.ContentType = "text/html; charset=utf-8"
-                ctx.Response.OutputStream.Write(page, 0, page.Length)
-                ctx.Response.Close()
-                If String.IsNullOrEmpty(code) Then
-                    RaiseEvent [Error]("Authorization code missing in redirect.")
-                    Throw New InvalidOperationException("Authorization code missing in redirect.")
-                End If
-
-                Dim form As New Dictionary(Of String, String) From {
-                    {"grant_type", "authorization_code"},
-                    {"code", code},
-                    {"redirect_uri", redirectUri}
-                }
-                If scope.Length > 0 Then form("scope") = scope
-                Dim tokens = Await ExchangeAsync(clientId, clientSecret, form, cancel).ConfigureAwait(False)
-                RaiseEvent Success("Signed in.")
-                Return tokens
-            Finally
-                Try
-                    listener.Stop()
-                Catch
-                End Try
-            End Try
-        End Using
+        RaiseEvent Info("Waiting for the sign-in redirect on port " & redirectPort)
+        Dim tok = Await SimpleGotoAuth.GetUserTokenAsync(clientId, clientSecret, If(scopes Is Nothing, Nothing, String.Join(" ", scopes))).ConfigureAwait(False)
+        RaiseEvent Success("Signed in.")
+        Return New TokenResponse With {.AccessToken = tok.AccessToken, .RefreshToken = tok.RefreshToken, .ExpiresIn = tok.ExpiresIn}
     End Function
 
     Public Function RefreshAsync(clientId As String, clientSecret As String, refreshToken As String,
