@@ -7,6 +7,9 @@
 set -euo pipefail
 cd "${BUILD_ROOT:-$(dirname "$0")}/bin"
 export MONO_IOMAP=all
+# A program started by a Windows path (the add-ons start <host folder>\Plugins\X.exe) gets its application folder
+# from Mono as the path up to its last '/', above bin/: it finds its assemblies in bin/ through MONO_PATH.
+export MONO_PATH="$PWD${MONO_PATH:+:$MONO_PATH}"
 mono RegistrationService.exe >/dev/null 2>&1 &
 service=$!
 trap 'kill $service 2>/dev/null || true' EXIT

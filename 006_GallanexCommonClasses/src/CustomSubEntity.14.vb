@@ -426,9 +426,10 @@ Partial Public Class CustomSubEntity
             Dim cNewCustomEntityDescriptor As CustomEntityDescriptor
 
             Dim strDTBFile As String = String.Empty
-            For Each File As System.IO.FileInfo In dir.GetFiles("*.dtb")
-                ' The table name is compared in upper case, and only the first matching .dtb
-                ' file is used.
+            For Each File As System.IO.FileInfo In dir.GetFiles("*.DTB")
+                ' The export writes <name>.DTB: the pattern takes its extension as written (a case-sensitive
+                ' file system needs it so). The table name is compared in upper case, and only the first
+                ' matching file is used.
                 If ImportTableName.ToUpper = Computer.JustFileNameNoExt(File.FullName) Then
                     strDTBFile = File.FullName
                     Exit For

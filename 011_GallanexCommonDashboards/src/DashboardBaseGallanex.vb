@@ -141,9 +141,11 @@ Public Class DashboardBaseGallanex
 #Region "Security"
     ''' <summary>
     ''' The security role of a role name, a Reporting.Data.SecurityRoles value (as the report security
-    ''' roles read them). Declared as an Enum: Reporting's references are built after this part's.
+    ''' roles read them). Declared as an Enum: Reporting's references are built after this part's. A role not set
+    ''' (a new dashboard's settings) is AllUsers, as a role not set allows everyone.
     ''' </summary>
     Public Shared Function GetSecurityRole(ByVal RoleName As String) As [Enum]
+        If String.IsNullOrEmpty(RoleName) Then Return Gallanex.Common.Reporting.Data.SecurityRoles.AllUsers
         Return Gallanex.Common.Reporting.Data.GetSecurityRole(RoleName)
     End Function
 

@@ -7,7 +7,7 @@ Imports Pw = Gallanex.AI.Pw
 ''' These fields are Shared, so one set of template DataSets and one FirstTime flag serve the whole
 ''' application domain.
 ''' </summary>
-Friend Class DocEngine
+Partial Friend Class DocEngine
     Friend Shared FirstTime As Boolean = True
     Friend Shared oDSTemplatesCalendar As New DataSet
     Friend Shared oDSTemplatesActivities As New DataSet

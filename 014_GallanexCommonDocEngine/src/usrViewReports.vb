@@ -300,9 +300,8 @@ Public Class usrViewReports
                     Report.RunReport(HostFramework.CurrentACTOLEDB2, HostFramework.CurrentDatabase, GridExReports.GetRow.DataRow.row("Location"), CurrentSecurityRole, ProductMode, HostApplication)
                 Case mnuDesign.Key
                     If File.Exists(Application.StartupPath & "\Plugins\Gallanex.UI.ReportDesigner.exe") Then
-                        ' The designer starts without arguments, so the selected report is not
-                        ' passed to it.
-                        System.Diagnostics.Process.Start(Application.StartupPath & "\Plugins\Gallanex.UI.ReportDesigner.exe")
+                        ' The designer starts on the selected report, as the ProcessStart run mode starts it.
+                        Reports.Run(HostFramework, HostApplication, CurrentSecurityRole, Reports.RunMode.ProcessStart, GridExReports.GetRow.DataRow.row("Location"), Nothing, Nothing, 0, Gallanex.Common.Classes.ACTData.ACTTableName.NAN, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, False)
                     End If
                 Case mnuRefresh.Key
                     RefreshReportsGrid(False)

@@ -6,7 +6,7 @@ Public Class Email
     ''' Builds a support e-mail describing a failed OleDb query and opens it for the user to review.
     ''' Returns False, after logging, if the message cannot be built or shown.
     ''' </summary>
-    Public Shared Function SendEmailviaOutLookSQL(ByVal oleException As System.Data.OleDb.OleDbException, ByVal SQLString As String) As Boolean
+    Public Shared Function SendEmailviaOutLookSQL(ByVal oleException As Exception, ByVal SQLString As String) As Boolean
         Try
             Dim sEmailAdress As String = "support@reportdesk.example"
             Dim ccList As String = " "

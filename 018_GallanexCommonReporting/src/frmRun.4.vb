@@ -347,7 +347,7 @@ Partial Public Class frmRun
         Me.PrintRibbonController1.RibbonControl.SelectedPage = RibbonPageRun
     End Sub
 
-    Private Sub BarButtonItem2_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub BarButtonItem2_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles mnu_Print.ItemClick, mnu_QuickPrint.ItemClick, mnu_Preview.ItemClick
         Try
 
             ' Validating first commits any edit still pending in a text box or filter control
@@ -383,7 +383,7 @@ Partial Public Class frmRun
     ''' Leaving for the Run page shows the criteria panels. Entering Preview rebuilds the document
     ''' every time, so criteria changed since the last preview take effect.
     ''' </summary>
-    Private Sub RibbonControl_SelectedPageChanging(sender As Object, e As DevExpress.XtraBars.Ribbon.RibbonPageChangingEventArgs)
+    Private Sub RibbonControl_SelectedPageChanging(sender As Object, e As DevExpress.XtraBars.Ribbon.RibbonPageChangingEventArgs) Handles RibbonControl1.SelectedPageChanging
         Try
             If Not e.Page Is Nothing Then
                 Select Case e.Page.Name.ToUpper

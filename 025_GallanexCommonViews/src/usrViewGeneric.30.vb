@@ -35,7 +35,7 @@ Partial Public Class usrViewGeneric
 
                 Select Case HostTableName
 
-                    Case ACTTableName.Companies
+                    Case ACTTableName.Companies, ACTTableName.Company
 
                         For Each DBField As CompanyFieldDescriptor In HostFramework.Companies.GetFieldDescriptors()
                             If HostFramework.PickLists.GetPickList(DBField) IsNot Nothing Then
@@ -47,7 +47,7 @@ Partial Public Class usrViewGeneric
                             End If
                         Next
 
-                    Case ACTTableName.Contacts
+                    Case ACTTableName.Contacts, ACTTableName.Contact
                         For Each DBField As ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors()
                             If HostFramework.PickLists.GetPickList(DBField) IsNot Nothing Then
                                 cboFilterPickLists1.Items.Add(New Gallanex.Common.Utilities.Objects.ObjectNamed(HostFramework.PickLists.GetPickList(DBField).Name, IIf(DBField.DisplayName = Nothing, DBField.Alias, DBField.DisplayName)))
@@ -63,7 +63,7 @@ Partial Public Class usrViewGeneric
                             End If
                         Next
 
-                    Case ACTTableName.Groups
+                    Case ACTTableName.Groups, ACTTableName.Group
                         For Each DBField As GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors()
                             If HostFramework.PickLists.GetPickList(DBField) IsNot Nothing Then
                                 cboFilterPickLists1.Items.Add(New Gallanex.Common.Utilities.Objects.ObjectNamed(HostFramework.PickLists.GetPickList(DBField).Name, IIf(DBField.DisplayName = Nothing, DBField.Alias, DBField.DisplayName)))
@@ -85,7 +85,7 @@ Partial Public Class usrViewGeneric
                             Next
                         End If
 
-                    Case ACTTableName.Opportunities
+                    Case ACTTableName.Opportunities, ACTTableName.Opportunity
 
                         cboFilterPickLists1.Items.Add(New Gallanex.Common.Utilities.Objects.ObjectNamed("OPPORTUNITY STATUS", "Status"))
                         cboFilterPickLists1.Items.Add(New Gallanex.Common.Utilities.Objects.ObjectNamed("OPPORTUNITY STAGE", "Stage"))

@@ -89,17 +89,17 @@ Partial Public Class usrViewGeneric
                             ' Opportunities, Contacts, Companies and Groups add no
                             ' private/completed condition. These cases must stay, or those tables
                             ' fall into Case Else, which throws and empties the whole filter.
-                            Case ACTTableName.Opportunities
+                            Case ACTTableName.Opportunities, ACTTableName.Opportunity
 
 
 
-                            Case ACTTableName.Contacts
+                            Case ACTTableName.Contacts, ACTTableName.Contact
 
 
-                            Case ACTTableName.Companies
+                            Case ACTTableName.Companies, ACTTableName.Company
 
 
-                            Case ACTTableName.Groups
+                            Case ACTTableName.Groups, ACTTableName.Group
 
 
                             Case ACTTableName.CustomSubEntity
@@ -282,7 +282,7 @@ Partial Public Class usrViewGeneric
             oFieldDataType = FieldDataType.Character
 
             Select Case HostTableName
-                Case ACTTableName.Companies
+                Case ACTTableName.Companies, ACTTableName.Company
                     Dim cfd As Act.Framework.Companies.CompanyFieldDescriptor
                     'Begin Process GetFieldDescriptorByANY for  *COMPANY* in TableName 
                     cfd = Gallanex.Common.Classes.Companies.GetCompanyFieldDescriptorByANY(sCustomField, HostFramework)
@@ -297,7 +297,7 @@ Partial Public Class usrViewGeneric
                         End If
                         oFieldDataType = cfd.ACTFieldType
                     End If
-                Case ACTTableName.Contacts
+                Case ACTTableName.Contacts, ACTTableName.Contact
                     Dim ccd As Act.Framework.Contacts.ContactFieldDescriptor
                     'Begin Process GetFieldDescriptorByANY for *CONTACT* in TableName 
                     ccd = Gallanex.Common.Classes.Contacts.GetContactFieldDescriptorByANY(sCustomField, HostFramework)
@@ -348,7 +348,7 @@ Partial Public Class usrViewGeneric
                         End If
                         oFieldDataType = fd.ACTFieldType
                     End If
-                Case ACTTableName.Groups
+                Case ACTTableName.Groups, ACTTableName.Group
                     Dim cfd As Act.Framework.Groups.GroupFieldDescriptor
                     'Begin Process GetFieldDescriptorByANY for  *GROUP* in TableName 
                     cfd = Gallanex.Common.Classes.Groups.GetGroupFieldDescriptorByANY(sCustomField, HostFramework)
@@ -412,7 +412,7 @@ Partial Public Class usrViewGeneric
                     End Select
                     oFieldDataType = FieldDataType.Character
 
-                Case ACTTableName.Opportunities
+                Case ACTTableName.Opportunities, ACTTableName.Opportunity
                     Dim fd As Act.Framework.MutableEntities.MutableEntityFieldDescriptor
                     'Begin Process GetFieldDescriptorByANY for *STATUSNUM* in TableName 
 

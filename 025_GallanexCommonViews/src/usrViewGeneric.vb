@@ -341,7 +341,7 @@ Partial Public Class usrViewGeneric
     Private ACTMenuRefreshCommandBar As Act.UI.Core.CommandBarControl
     Private ACTMenuSortCommandBar As Act.UI.Core.CommandBarControl
 
-    Private _SQLCurrentWherefromFindForm As String
+    Private _SQLCurrentWherefromFindForm As String = String.Empty
 
 #End Region
     Private _EntityManagerExtended As CustomSubEntityManager(Of CustomSubEntityGallanex)
@@ -378,7 +378,7 @@ Partial Public Class usrViewGeneric
     ''' These are public fields, not properties. Any caller can set them at any time without this
     ''' control being notified, so a change only takes effect the next time code here reads them.
     ''' </summary>
-    Public EntityDataMode As GallanexEnumorators.EntityDataMode
+    Public EntityDataMode As GallanexEnumorators.EntityDataMode = GallanexEnumorators.EntityDataMode.ACTOLEDB2
     Public EntitySQLMode As GallanexEnumorators.EntitySQLStandard
 
 

@@ -401,9 +401,9 @@ Partial Public Class UsrViewTaskList
 		Me.EntityViewMode = CType(EntityViewMode, GallanexEnumorators.EntityViewMode)
 
 
-		' Without a host the constructor stops here. Only the modes are set, and no grid,
-		' preferences or handlers are created.
-		If Me.HostApplication Is Nothing Then Exit Sub
+		' Without a framework (ACT!'s, or the Sidekick's own, which has no ACT! window) the
+		' constructor stops here. Only the modes are set, and no grid, preferences or handlers are created.
+		If Me.HostFramework Is Nothing Then Exit Sub
 		Gallanex.Common.GridEx.GridExFunctions.GridExSetDefaultStyle(GridEXDateRange)
 		Gallanex.Common.GridEx.GridExFunctions.GridExSetDefaultStyle(GridEXTypes)
 		Gallanex.Common.GridEx.GridExFunctions.GridExSetDefaultStyle(GridEXPriorities)

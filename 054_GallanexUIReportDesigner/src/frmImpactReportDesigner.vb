@@ -203,6 +203,9 @@ Partial Public Class frmImpactReportDesigner
                 Gallanex.Common.Utilities.LogError.Write(ex, "AfterLogon:GetEnvironmentVariable")
             End Try
 
+            ' The arguments its callers start it with (a report or autorun file and a connection).
+            ReadArguments(My.Application.CommandLineArgs)
+
             ' And binds tighter than Or, so this reads as: upgraded, or trial while not logged on.
             ' An upgraded product therefore signs in even when a connection string is already set.
             If Me.ProductMode = GallanexEnumorators.ProductMode.Normal_Upgraded Or (Me.ProductMode = GallanexEnumorators.ProductMode.Trial) And Me.IsLoggedOn = False Then

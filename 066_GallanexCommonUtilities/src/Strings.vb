@@ -145,7 +145,56 @@ Public Class Strings
     End Function
 
     Public Shared Function SingularToPlural(ByVal singular As String) As String
-        Return singular
+        Dim str1 As String = singular.ToLower
+        Dim plural As String
+        ' Special cases are matched in lowercase and written in title case. Case is restored from
+        ' the input at the end.
+        Select Case str1
+            Case "foot" : plural = "Feet"
+            Case "child" : plural = "Children"
+            Case "man" : plural = "Men"
+            Case "person" : plural = "Personnel"
+            Case "mouse" : plural = "Mice"
+            Case "nucleus" : plural = "Nuclei"
+            Case "deer" : plural = "Deer"
+            Case "syllabus" : plural = "Syllabi"
+            Case "focus" : plural = "Foci"
+            Case "fungus" : plural = "Fungi"
+            Case "thesis" : plural = "Theses"
+            Case "index" : plural = "Indices"
+            Case "appendix" : plural = "Appendices"
+            Case "criterion" : plural = "Criteria"
+            Case "memo" : plural = "Memos"
+            Case "cello" : plural = "Cellos"
+            Case "xxxxxxxxxxxxxx" : plural = "xxxxxxxxxxxxxxxx"
+            Case "woman" : plural = "Women"
+            Case "criterion" : plural = "Criteria"
+            Case Else
+
+                ' A consonant plus y becomes ies, as in "city" to "cities". A vowel plus y, as in
+                ' "day", falls to the plain s rule.
+                If str1.EndsWith("y") AndAlso ("aeiou").IndexOf(str1.Substring(str1.Length - 2, 1)) < 0 Then
+                    plural = singular.Substring(0, singular.Length - 1) + "ies"
+                ElseIf str1.EndsWith("s") Or str1.EndsWith("x") Or str1.EndsWith("x") Or str1.EndsWith("sh") Or str1.EndsWith("ch") Then
+                    plural = singular + "es"
+                ElseIf str1.EndsWith("s") Then
+                    plural = singular.Substring(0, singular.Length - 1) + "es"
+                Else
+                    plural = singular + "s"
+                End If
+        End Select
+
+        ' Input in all lowercase returns lowercase, and input in all caps returns caps. Anything
+        ' else returns the table's title case or the rule's result built on the original text. For
+        ' example, "CHILD" gives "CHILDREN".
+        If singular = str1 Then
+            Return plural.ToLower
+        ElseIf singular = singular.ToUpper Then
+            Return plural.ToUpper
+        Else
+            Return plural
+        End If
+
     End Function
 
     ''' <summary>

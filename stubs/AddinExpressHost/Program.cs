@@ -2,6 +2,7 @@
 // Outlook window: creates the form's host objects, locks the host window, lets the form offset its position, applies
 // the positions and unlocks. A plain window stands in for the Outlook window.
 //   AddinExpressHost.exe [hostVersion] [inspector|explorer] [itemType] [--close-after SECONDS]
+// With Word or Outlook as its first argument it hosts an Office add-in module instead (OfficeHostWindow).
 using System;
 using System.Drawing;
 using System.Windows.Forms;
@@ -14,6 +15,14 @@ namespace AddinExpressHost
         [STAThread]
         private static int Main(string[] args)
         {
+            // AddinExpressHost.exe Word|Outlook ADDIN ...: the add-in module of bin/ADDIN.dll in Word or Outlook.
+            if (args.Length > 1 && (args[0] == "Word" || args[0] == "Outlook"))
+            {
+                Application.EnableVisualStyles();
+                var addin = System.Reflection.Assembly.LoadFrom(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, args[1] + ".dll"));
+                Application.Run(new OfficeHostWindow(args[0], addin, args.Length > 2 ? args[2] : null, args.Length > 3 ? args[3] : null));
+                return 0;
+            }
             int hostVersion = args.Length > 0 ? int.Parse(args[0]) : 11;
             bool inspector = args.Length <= 1 || args[1] != "explorer";
             int itemType = args.Length > 2 && !args[2].StartsWith("--") ? int.Parse(args[2]) : 0;

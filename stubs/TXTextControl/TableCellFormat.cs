@@ -8,5 +8,6 @@ namespace TXTextControl
         public int RightBorderWidth { get; set; }
         public int TopBorderWidth { get; set; }
         public int BottomBorderWidth { get; set; }
+        public VerticalAlignment VerticalAlignment { get; set; }
     }
 }

@@ -144,7 +144,7 @@ Public Class DialogsTests
 
     ''' <summary>
     ''' The contact entity's name set in the settings window renames ACT!'s contact menus and views
-    ''' (RenameCONTACTMenuAndView), and putting the original back restores ACT!'s captions.
+    ''' (RenameCONTACTMenuAndView; the plural menus take the plural name), and putting the original back restores ACT!'s captions.
     ''' </summary>
     <Fact>
     Sub RenamingTheContactEntityRenamesItsMenusAndBack()
@@ -153,6 +153,7 @@ Public Class DialogsTests
             Dim Menus = App.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection
             ACTAPPFunctions.RenameCONTACTMenuAndView("Client", App, False)
             Assert.Equal("Client &List", Menus.Item("act-ui://com.act/application/menu/view/contactlist").Text)
+            Assert.Equal("Clients", Menus.Item("act-ui://com.act/application/menu/contact").Text)
             ACTAPPFunctions.RenameCONTACTMenuAndView("Client", App, True)
             Assert.Equal("Contact &List", Menus.Item("act-ui://com.act/application/menu/view/contactlist").Text)
             Assert.Equal("&Contacts", Menus.Item("act-ui://com.act/application/menu/contact").Text)

@@ -21,7 +21,7 @@ Public Class LicensedViewsTests
             Program.Start()
             Assert.True(Program.Join(90000), "the host did not close")
             Assert.Null(Hand.Failure)
-            Return {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray()}
+            Return {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray(), Hand.Listed.ToArray()}
         Finally
             AppDomain.Unload(Domain)
         End Try
@@ -42,6 +42,8 @@ Public Class LicensedViewsTests
                       "GroupDetail:UsrViewTaskListGroupDetails"}, Noted(0))
         Assert.Equal({"frmImporter"}, Noted(1))
         Assert.Equal({"Call", "Meeting", "To-do"}, Noted(2))
+        ' the lists' rows, read by SQL through ACT!'s OLE DB provider from the sample database
+        Assert.Equal({"ContactList:5", "CompanyList:2", "GroupList:2"}, Noted(3))
     End Sub
 
     ''' <summary>
@@ -90,6 +92,7 @@ Public Class LicensedHand
     Public Shown As New List(Of String)
     Public Windows As New List(Of String)
     Public Scheduled As New List(Of String)
+    Public Listed As New List(Of String)
     Private Mode, Job As String
     Private Started As Boolean
     Private Answer As DialogResult = DialogResult.No
@@ -186,6 +189,8 @@ Public Class LicensedHand
                     Host.Pump(300)
                     Dim Own As Control = Host.Find(App, V.Value.Item2)
                     If Own IsNot Nothing AndAlso Not Own.IsDisposed Then Shown.Add(V.Key & ":" & Own.Name)
+                    Dim List As Gallanex.Common.Views.usrGridExGeneric = If(Own Is Nothing, Nothing, TryCast(Host.Find(Own, "usrGridExGeneric"), Gallanex.Common.Views.usrGridExGeneric))
+                    If List IsNot Nothing AndAlso TypeOf List.GridEX.DataSource Is DataTable Then Listed.Add(V.Key & ":" & CType(List.GridEX.DataSource, DataTable).Rows.Count)
                 Next
                 Host.MenuItem(App, "act-ui://com.act/application/menu/file/ImportIntoCustomTables").PerformClick()
                 Host.Pump(500)

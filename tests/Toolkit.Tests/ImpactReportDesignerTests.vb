@@ -11,7 +11,7 @@ Public Class ImpactReportDesignerTests
     ''' The report designer program's list: a report made with Report.CreateReport in the database's
     ''' reports folder is listed (name, category, author), and a double-click on it opens it in the
     ''' designer window, which the list keeps as open. The test starts behind the licence check and the
-    ''' log-on (ACT!'s OLE DB provider, which Mono lacks), with the state a log-on leaves.
+    ''' log-on, with the state a log-on to the sample database leaves.
     ''' </summary>
     <Fact>
     Public Sub ListedReportOpensInTheDesignerOnDoubleClick()
@@ -20,7 +20,7 @@ Public Class ImpactReportDesignerTests
         Report.CreateReport("", ReportType.Table, "CONTACT", "SELECT CONTACT.CONTACT FROM [CONTACT]", "Sample", path, "All contacts", "Alex Reed", Data.SecurityRoles.AllUsers, "Sales", True)
 
         Using list As New Gallanex.UI.ReportDesigner.frmImpactReportDesigner()
-            SetField(list, "CurrentConnectionString", "Provider=ACTOLEDB2.1;Data Source=Sample.pad;")
+            SetField(list, "CurrentConnectionString", "Provider=ACTOLEDB2.1;Data Source=" & IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ImpactReportDesignerTests).Assembly.Location), "sample.xml") & ";")
             SetField(list, "CurrentDatabase", "Sample")
             SetField(list, "CurrentReportsFolder", folder)
             SetField(list, "CurrentSecurityRole", Data.SecurityRoles.Administrator)

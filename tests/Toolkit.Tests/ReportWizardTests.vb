@@ -56,6 +56,30 @@ Public Class ReportWizardTests
         Directory.Delete(folder, True)
     End Sub
 
+    ''' <summary>
+    ''' The wizard opened on the sample database (the connection a log-on gives) lists its tables and, for the table
+    ''' chosen, that table's fields, both read from ACT_COLUMNS through ACT!'s OLE DB provider.
+    ''' </summary>
+    <Fact>
+    Public Sub WizardListsTheDatabasesTablesAndFields()
+        Dim data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportWizardTests).Assembly.Location), "sample.xml"), data)
+        Dim framework As New Act.Framework.ActFramework
+        framework.LogOn(data, "Alex Reed", "")
+        Using wizard As New Gallanex.UI.ReportDesigner.frmWizard("Contact", data, framework.CurrentDatabase, framework.CurrentACTOLEDB2, Path.GetTempPath(), "Alex Reed", Nothing)
+            wizard.Show()
+            Dim tables As ListBox = Find(Of ListBox)(wizard, "lstParentTable")
+            Assert.Contains("CONTACT", tables.Items.Cast(Of Object).Select(Function(t) t.ToString()))
+            Assert.Contains("HISTORY", tables.Items.Cast(Of Object).Select(Function(t) t.ToString()))
+            tables.SelectedItem = tables.Items.Cast(Of Object).First(Function(t) t.ToString() = "CONTACT")
+            Find(Of Janus.Windows.GridEX.GridEX)(wizard, "GridExReportTypes").Row = 2
+            Click(wizard, "uiBtnNext")
+            Click(wizard, "uiBtnNext")
+            Dim fields As ListBox = Find(Of ListBox)(wizard, "lbAvailParentFields")
+            Assert.Contains("BUSINESS_CITY", fields.Items.Cast(Of ObjectNamed).Select(Function(f) f.Value.ToString()))
+        End Using
+    End Sub
+
     ''' <summary>A field of the table's columns, as ACT_COLUMNS lists them, chosen with the page's add button.</summary>
     Private Shared Sub ChooseField(ByVal wizard As Form, ByVal list As String, ByVal button As String, ByVal column As String, ByVal display As String)
         Dim fields As ListBox = Find(Of ListBox)(wizard, list)

@@ -10,9 +10,14 @@ Imports Xunit
 ''' </summary>
 Public Class GenericViewTests
 
-    Private Shared Function LogOn() As Act.UI.ActApplication
+    Private Shared Function LogOn(Optional ByVal Edit As Action(Of XElement) = Nothing) As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(GenericViewTests).Assembly.Location), "sample.xml"), File)
+        If Edit IsNot Nothing Then
+            Dim Data As XElement = XElement.Load(File)
+            Edit(Data)
+            Data.Save(File)
+        End If
         Dim App As New Act.UI.ActApplication
         App.Show()
         App.Logon(File, "Alex Reed", "")
@@ -62,10 +67,59 @@ Public Class GenericViewTests
                 form.Show()
                 View.RefreshList(True)
 
-                ' The list shows the table its contact loader returns (the loader reads the rows by SQL
-                ' through ACT!'s OLE DB provider, which Mono lacks, so the table stays empty here).
+                ' The list shows the table its contact loader reads by SQL through ACT!'s OLE DB provider: the
+                ' sample contacts, by name.
                 Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
                 Assert.Equal("EntityItems", DirectCast(Grid.DataSource, DataTable).TableName)
+                Assert.Equal({"Alex Reed", "Dana Moss", "Lee Carter", "Pat Nguyen", "Sam Ortiz"}, Names(Grid))
+
+                ' Modify on a row (the row's double-click) opens that contact in the host.
+                Grid.Row = 2
+                View.SubItemEdit()
+                Assert.Equal("Lee Carter", App.ApplicationState.CurrentContact.FullName)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    Private Shared Function Names(ByVal Grid As Janus.Windows.GridEX.GridEX) As String()
+        Return DirectCast(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("CONTACT Contact"))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The City field has a pick list of the cities (in the data file, as ACT! binds one to a field): picked for the
+    ''' view's first filter panel, the panel lists the cities, and a city left ticked alone narrows the list to its contacts.
+    ''' </summary>
+    <Fact>
+    Public Sub ContactViewNarrowsToTheCityTickedInItsFilterPanel()
+        Dim App As Act.UI.ActApplication = LogOn(Sub(Data As XElement)
+                                                     For Each City As String In {"Springfield", "Riverton", "Lakeside"}
+                                                         Data.Add(New XElement("PickList", New XElement("ID", Guid.NewGuid()), New XElement("Name", "Cities"), New XElement("Item", City)))
+                                                     Next
+                                                     Data.Elements("Field").First(Function(F) F.Element("Column").Value = "BUSINESS_CITY").Add(New XElement("PickList", "Cities"))
+                                                 End Sub)
+        Try
+            Using form As New Form
+                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+                Dim View As New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+                                               Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty)
+                form.Controls.Add(View)
+                form.Show()
+                View.RefreshList(True)
+
+                Dim PickLists As ComboBox = DirectCast(View.Controls.Find("cboFilterPickLists1", True)(0), ComboBox)
+                PickLists.SelectedItem = PickLists.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed)().First(Function(I) I.Text = "City")
+                Dim Cities As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX_Custom1", True)(0), Janus.Windows.GridEX.GridEX)
+                For Each Row As Janus.Windows.GridEX.GridEXRow In Cities.GetRows()
+                    Row.IsChecked = CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton"
+                Next
+                ' the panel's handler of a changed tick
+                GetType(usrViewGeneric).GetMethod("GridEX_Custom1_CellValueChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(View, {Nothing, Nothing})
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
+                Assert.Equal({"Lee Carter", "Sam Ortiz"}, Names(Grid))
             End Using
         Finally
             App.Close()

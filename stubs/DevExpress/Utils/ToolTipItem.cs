@@ -9,6 +9,8 @@ namespace DevExpress.Utils
         public string Text { get; set; }
         public int LeftIndent { get; set; }
         public AppearanceObject Appearance { get { return appearance ?? (appearance = new AppearanceObject()); } }
+        /// <summary>The item's image (the older name of ImageOptions.Image).</summary>
+        public System.Drawing.Image Image { get { return ImageOptions.Image; } set { ImageOptions.Image = value; } }
         public ToolTipItemImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new ToolTipItemImageOptions()); } }
     }
 }

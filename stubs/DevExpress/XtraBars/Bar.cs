@@ -11,6 +11,7 @@ namespace DevExpress.XtraBars
         public BarDockStyle DockStyle { get; set; }
         public BarCanDockStyle CanDockStyle { get; set; }
         public System.Drawing.Point FloatLocation { get; set; }
+        public BarOptions OptionsBar { get; } = new BarOptions();
 
         /// <summary>The bar's items, in order.</summary>
         public System.Collections.Generic.List<LinkPersistInfo> LinksPersistInfo { get; } = new System.Collections.Generic.List<LinkPersistInfo>();

@@ -5,6 +5,7 @@ namespace DevExpress.XtraBars
     [System.Flags]
     public enum BarCanDockStyle
     {
-        Top = 1
+        Top = 1,
+        Bottom = 2
     }
 }

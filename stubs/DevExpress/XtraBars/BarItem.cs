@@ -24,6 +24,9 @@ namespace DevExpress.XtraBars
         public System.Drawing.Image Glyph { get { return ImageOptions.Image; } set { ImageOptions.Image = value; } }
         public System.Drawing.Image LargeGlyph { get { return ImageOptions.LargeImage; } set { ImageOptions.LargeImage = value; } }
 
+        /// <summary>The item's image in its manager's image list (the older name of ImageOptions.ImageIndex).</summary>
+        public int ImageIndex { get { return ImageOptions.ImageIndex; } set { ImageOptions.ImageIndex = value; } }
+
         /// <summary>Raises ItemClick as a click on the item does (nothing while disabled).</summary>
         public void PerformClick()
         {

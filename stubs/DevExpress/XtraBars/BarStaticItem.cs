@@ -7,6 +7,7 @@ namespace DevExpress.XtraBars
         public int LeftIndent { get; set; }
         public int RightIndent { get; set; }
         public int Width { get; set; }
+        public DevExpress.XtraEditors.Controls.BorderStyles Border { get; set; }
         public System.Drawing.StringAlignment TextAlignment { get; set; }
     }
 }

@@ -45,7 +45,7 @@ namespace DevExpress.XtraPrinting
             System.IO.File.WriteAllLines(path, Lines(string.IsNullOrEmpty(separator) ? "," : separator, quote), encoding ?? System.Text.Encoding.UTF8);
         }
 
-        private System.Collections.Generic.List<string> Lines(string separator, bool quote)
+        internal System.Collections.Generic.List<string> Lines(string separator, bool quote)
         {
             var lines = new System.Collections.Generic.List<string>();
             System.Data.DataTable t = Table();

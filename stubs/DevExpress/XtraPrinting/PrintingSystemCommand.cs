@@ -48,6 +48,12 @@ namespace DevExpress.XtraPrinting
         Watermark,
         Zoom,
         ZoomIn,
-        ZoomOut
+        ZoomOut,
+        ClosePreview,
+        Customize,
+        OpenDocument,
+        PageSize,
+        Parameters,
+        SaveDocument
     }
 }

@@ -90,9 +90,25 @@ namespace Act.Framework.Lookups
                     return text.EndsWith(value, System.StringComparison.OrdinalIgnoreCase);
                 case OperatorEnum.NotEqual: case OperatorEnum.NotEquals: case OperatorEnum.NotEqualTo: case OperatorEnum.DoNotEqual: case OperatorEnum.IS_NOT_EQUAL_TO:
                     return !Same(v, text, value);
+                case OperatorEnum.GreaterThan: case OperatorEnum.GREATER:
+                    return text.Length > 0 && Order(text, value) > 0;
+                case OperatorEnum.GreaterThanOrEqualTo: case OperatorEnum.IsGreaterThanOrEqualTo: case OperatorEnum.GreaterThanOrEqual: case OperatorEnum.GREATER_EQUAL:
+                    return text.Length > 0 && Order(text, value) >= 0;
+                case OperatorEnum.LessThan: case OperatorEnum.IsLessThan: case OperatorEnum.LESS:
+                    return text.Length > 0 && Order(text, value) < 0;
+                case OperatorEnum.LessThanOrEqualTo: case OperatorEnum.LessThanOrEqual: case OperatorEnum.LESS_EQUAL:
+                    return text.Length > 0 && Order(text, value) <= 0;
                 default:
                     return Same(v, text, value);
             }
+        }
+
+        /// <summary>How the field's value orders against the criterion's: as numbers where both are, else as texts.</summary>
+        private static int Order(string text, string value)
+        {
+            decimal a, b;
+            if (decimal.TryParse(text, out a) && decimal.TryParse(value, out b)) return a.CompareTo(b);
+            return string.Compare(text.Trim(), value.Trim(), System.StringComparison.OrdinalIgnoreCase);
         }
 
         private static bool Same(object v, string text, string value)

@@ -6,13 +6,16 @@ namespace DevExpress.XtraBars.Ribbon
         public void BeginInit() { }
         public void EndInit() { }
         private readonly System.Windows.Forms.FlowLayoutPanel strip = new System.Windows.Forms.FlowLayoutPanel();
+        private readonly System.Windows.Forms.FlowLayoutPanel tabs = new System.Windows.Forms.FlowLayoutPanel { Dock = System.Windows.Forms.DockStyle.Top, Height = 30, WrapContents = false };
 
         public RibbonControl()
         {
             Dock = System.Windows.Forms.DockStyle.Top;
             strip.Dock = System.Windows.Forms.DockStyle.Fill;
             strip.WrapContents = false;
+            strip.AutoScroll = true;
             Controls.Add(strip);
+            Controls.Add(tabs);
             ExpandCollapseItem = new RibbonExpandCollapseItem();
             SearchEditItem = new RibbonSearchEditItem();
         }
@@ -49,14 +52,24 @@ namespace DevExpress.XtraBars.Ribbon
         /// <summary>The control or application menu shown below the application button when it is pressed.</summary>
         public object ApplicationButtonDropDownControl { get; set; }
 
-        /// <summary>Lays out the first visible page: one button per visible item of its visible groups; a
-        /// button click raises the item's ItemClick.</summary>
+        /// <summary>Lays out a tab per visible page (a click selects the page) and the selected page (else the first
+        /// visible one): one button per visible item of its visible groups; a button click raises the item's ItemClick.</summary>
         public void RefreshItems()
         {
             strip.Controls.Clear();
+            tabs.Controls.Clear();
+            RibbonPage shown = selectedPage != null && selectedPage.Visible && Pages.Contains(selectedPage) ? selectedPage : Pages.Find(p => p.Visible);
             foreach (RibbonPage page in Pages)
             {
                 if (!page.Visible) continue;
+                RibbonPage tabPage = page;
+                var tab = new System.Windows.Forms.RadioButton { Text = page.Text, Appearance = System.Windows.Forms.Appearance.Button, AutoSize = true, MinimumSize = new System.Drawing.Size(0, 24), Checked = page == shown, Tag = page };
+                tab.Click += (sender, e) => { SelectedPage = tabPage; RefreshItems(); };
+                tabs.Controls.Add(tab);
+            }
+            foreach (RibbonPage page in Pages)
+            {
+                if (page != shown) continue;
                 foreach (RibbonPageGroup group in page.Groups)
                 {
                     if (!group.Visible) continue;

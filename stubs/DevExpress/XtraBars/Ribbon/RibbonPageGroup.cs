@@ -17,6 +17,9 @@ namespace DevExpress.XtraBars.Ribbon
         /// <summary>The items the group shows, in order.</summary>
         public RibbonPageGroupItemLinkCollection ItemLinks { get; } = new RibbonPageGroupItemLinkCollection();
 
+        /// <summary>The group's image (the older name of ImageOptions.Image).</summary>
+        public System.Drawing.Image Glyph { get { return ImageOptions.Image; } set { ImageOptions.Image = value; } }
+
         public DevExpress.XtraBars.BarItemImageOptions ImageOptions { get { return imageOptions ?? (imageOptions = new DevExpress.XtraBars.BarItemImageOptions()); } }
     }
 }

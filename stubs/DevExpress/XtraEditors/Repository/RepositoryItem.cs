@@ -5,6 +5,7 @@ namespace DevExpress.XtraEditors.Repository
     {
         public string Name { get; set; }
         public bool AutoHeight { get; set; } = true;
+        public bool UseParentBackground { get; set; }
 
         /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
         public void BeginInit() { }

@@ -3,7 +3,6 @@ namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemProgressBar : RepositoryItem
     {
-        // Name comes from RepositoryItem.
-        public bool UseParentBackground { get; set; }
+        // Name and UseParentBackground come from RepositoryItem.
     }
 }

@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraReports.UserDesigner.FieldListDockPanel (outside code that can't be had): the designer's field list panel.
 namespace DevExpress.XtraReports.UserDesigner
 {
-    public class FieldListDockPanel : DevExpress.XtraBars.Docking.DockPanel
+    public class FieldListDockPanel : DesignDockPanel
     {
         public bool ShowNodeToolTips { get; set; }
         public bool ShowParametersNode { get; set; } = true;

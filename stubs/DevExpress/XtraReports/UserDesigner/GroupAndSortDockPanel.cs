@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraReports.UserDesigner.GroupAndSortDockPanel (outside code that can't be had): the designer's group and sort panel.
 namespace DevExpress.XtraReports.UserDesigner
 {
-    public class GroupAndSortDockPanel : DevExpress.XtraBars.Docking.DockPanel
+    public class GroupAndSortDockPanel : DesignDockPanel
     {
     }
 }

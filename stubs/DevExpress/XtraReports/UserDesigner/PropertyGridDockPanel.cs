@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraReports.UserDesigner.PropertyGridDockPanel (outside code that can't be had): the designer's property grid panel.
 namespace DevExpress.XtraReports.UserDesigner
 {
-    public class PropertyGridDockPanel : DevExpress.XtraBars.Docking.DockPanel
+    public class PropertyGridDockPanel : DesignDockPanel
     {
     }
 }

@@ -4,5 +4,6 @@ namespace DevExpress.XtraReports.UserDesigner
     public class RecentlyUsedItemsComboBox : DevExpress.XtraEditors.Repository.RepositoryItem
     {
         public DevExpress.XtraEditors.Controls.EditorButtonCollection Buttons { get; } = new DevExpress.XtraEditors.Controls.EditorButtonCollection();
+        public int DropDownRows { get; set; } = 7;
     }
 }

@@ -74,6 +74,18 @@ namespace DevExpress.XtraReports.UserDesigner
         JustifyLeft,
         JustifyCenter,
         JustifyRight,
-        JustifyJustify
+        JustifyJustify,
+        SaveAll,
+        AlignTop,
+        AlignBottom,
+        AlignLeft,
+        AlignRight,
+        Delete,
+        SelectAll,
+        ShowTabbedInterface,
+        ShowWindowInterface,
+        MdiCascade,
+        MdiTileHorizontal,
+        MdiTileVertical
     }
 }

@@ -12,6 +12,10 @@ namespace DevExpress.XtraReports.UserDesigner
         public System.Collections.Generic.List<DevExpress.XtraBars.Docking.DockPanel> HiddenPanels { get; } = new System.Collections.Generic.List<DevExpress.XtraBars.Docking.DockPanel>();
         public DevExpress.Utils.ImageCollectionStreamer ImageStream { get; set; }
         public System.Collections.Generic.List<string> TopZIndexControls { get; } = new System.Collections.Generic.List<string>();
+        public XRDesignPanel XRDesignPanel { get; set; }
+
+        /// <summary>The panels docked to the form's sides, as added.</summary>
+        public System.Collections.Generic.List<DevExpress.XtraBars.Docking.DockPanel> RootPanels { get; } = new System.Collections.Generic.List<DevExpress.XtraBars.Docking.DockPanel>();
 
         /// <summary>The designer's panel of that kind among the hidden panels (Nothing when there is none).</summary>
         public DevExpress.XtraBars.Docking.DockPanel this[DesignDockPanelType panelType]

@@ -10,7 +10,7 @@ namespace DevExpress.XtraReports.UserDesigner
         public System.Windows.Forms.Form Form { get; set; }
         public System.Windows.Forms.Control ContainerControl { get; set; }
         public DevExpress.XtraBars.BarAndDockingController Controller { get; set; }
-        public XRTabbedMdiManager XtraTabbedMdiManager { get; set; }
+        public DevExpress.XtraTabbedMdi.XtraTabbedMdiManager XtraTabbedMdiManager { get; set; }
         public System.Collections.Generic.List<XRDesignPanelListener> DesignPanelListeners { get; } = new System.Collections.Generic.List<XRDesignPanelListener>();
 
         /// <summary>The design panel of the report opened last (Nothing before one is opened).</summary>

@@ -1,7 +1,7 @@
 // Stands in for DevExpress.XtraReports.UserDesigner.XRDesignPanel (outside code that can't be had): the panel a report is designed in.
 namespace DevExpress.XtraReports.UserDesigner
 {
-    public class XRDesignPanel : System.Windows.Forms.Panel, System.IServiceProvider
+    public class XRDesignPanel : System.Windows.Forms.Panel, System.IServiceProvider, System.ComponentModel.ISupportInitialize
     {
         private readonly System.Collections.Generic.List<ICommandHandler> commandHandlers = new System.Collections.Generic.List<ICommandHandler>();
         private readonly System.Windows.Forms.TreeView outline = new System.Windows.Forms.TreeView { Dock = System.Windows.Forms.DockStyle.Fill };
@@ -58,7 +58,8 @@ namespace DevExpress.XtraReports.UserDesigner
 
         public void ExecCommand(ReportCommand command) { ExecCommand(command, new object[0]); }
 
-        /// <summary>Passes the command to the first handler that takes it, and on while a handler asks for the next one.</summary>
+        /// <summary>Passes the command to the first handler that takes it, and on while a handler asks for the next one;
+        /// past the last, the panel's own handling: NewReport opens a new blank report (its top margin, detail and bottom margin bands).</summary>
         public void ExecCommand(ReportCommand command, object[] args)
         {
             foreach (ICommandHandler handler in commandHandlers.ToArray())
@@ -68,7 +69,20 @@ namespace DevExpress.XtraReports.UserDesigner
                 handler.HandleCommand(command, args);
                 if (!useNextHandler) return;
             }
+            if (command == ReportCommand.NewReport)
+            {
+                var report = new DevExpress.XtraReports.UI.XtraReport();
+                report.Bands.AddRange(new DevExpress.XtraReports.UI.Band[] {
+                    new DevExpress.XtraReports.UI.TopMarginBand { Name = "TopMargin" },
+                    new DevExpress.XtraReports.UI.DetailBand { Name = "Detail" },
+                    new DevExpress.XtraReports.UI.BottomMarginBand { Name = "BottomMargin" } });
+                OpenReport(report);
+            }
         }
+
+        /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
 
         /// <summary>The components selected in the designer.</summary>
         public object[] GetSelectedComponents()

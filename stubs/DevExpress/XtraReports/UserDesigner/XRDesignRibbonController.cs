@@ -12,8 +12,18 @@ namespace DevExpress.XtraReports.UserDesigner
         public XRDesignDockManager XRDesignDockManager { get; set; }
         public XRDesignPanel XRDesignPanel { get; set; }
 
-        /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
         public void BeginInit() { }
-        public void EndInit() { }
+
+        /// <summary>At the end of the designer's settings, joins the ribbon's command items to the design panel:
+        /// a click on one gives its command to the panel.</summary>
+        public void EndInit()
+        {
+            if (RibbonControl == null) return;
+            foreach (DevExpress.XtraBars.BarItem item in RibbonControl.Items)
+            {
+                var commandItem = item as CommandBarItem;
+                if (commandItem != null) commandItem.ItemClick += (sender, e) => { if (XRDesignPanel != null) XRDesignPanel.ExecCommand(commandItem.Command); };
+            }
+        }
     }
 }

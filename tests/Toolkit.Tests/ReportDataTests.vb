@@ -1,0 +1,117 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Gallanex.Common.Reporting
+Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
+Imports Xunit
+
+''' <summary>
+''' Reports on the sample database through ACT!'s OLE DB provider (the logged-on framework's CurrentACTOLEDB2, as
+''' the Reports view hands it on): a run from the Reports list previews the report's rows; the designer opens a
+''' report with its query's columns; the report designer program logs on and lists the reports.
+''' </summary>
+Public Class ReportDataTests
+
+    Private Shared Function LogOn() As Act.Framework.ActFramework
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportDataTests).Assembly.Location), "sample.xml"), File)
+        Dim Framework As New Act.Framework.ActFramework
+        Framework.LogOn(File, "Alex Reed", "")
+        Return Framework
+    End Function
+
+    Private Shared Function NewReport(ByVal Framework As Act.Framework.ActFramework, ByVal Query As String) As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "rr-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Dim File As String = Path.Combine(Folder, "Riverton.repx")
+        Report.CreateReport(Framework.CurrentACTOLEDB2, ReportType.Table, "CONTACT", Query, Framework.CurrentDatabase, File, "", "Alex Reed", Data.SecurityRoles.AllUsers, "Sales", True)
+        Return File
+    End Function
+
+    ''' <summary>Acts once on the first shown window of the type named (polled on the UI thread, as a modal loop runs).</summary>
+    Private Shared Sub OnWindow(ByVal TypeName As String, ByVal Action As Action(Of Form))
+        Dim T As New Timer With {.Interval = 150}
+        Dim Started As Date = Now
+        AddHandler T.Tick, Sub()
+                               If Now > Started.AddSeconds(20) Then T.Stop() : Return
+                               Dim F As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(W) W.Visible AndAlso W.GetType().Name = TypeName)
+                               If F Is Nothing Then Return
+                               T.Stop()
+                               Action(F)
+                           End Sub
+        T.Start()
+    End Sub
+
+    Private Shared Function Descendants(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(Descendants(C)))
+    End Function
+
+    Private Shared Function Find(ByVal Parent As Control, ByVal Name As String) As Control
+        Return Parent.Controls.Find(Name, True).FirstOrDefault()
+    End Function
+
+    ''' <summary>
+    ''' Run from the Reports list (Report.RunReport with the framework's connection, as usrViewReports' Run does), the
+    ''' report's window opens; its Print Preview page previews the sample contacts the report's query selects.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportRunPreviewsTheSampleRows()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim File As String = NewReport(Framework, "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY FROM CONTACT ORDER BY CONTACT.CONTACT")
+        Dim Preview As String = Path.Combine(Path.GetDirectoryName(File), "preview.csv")
+        OnWindow("frmRun", Sub(F)
+                               Dim Ribbon As Control = Find(F, "RibbonControl1")
+                               Descendants(Ribbon).OfType(Of RadioButton)().First(Function(T) T.Text = "Print Preview").PerformClick()
+                               Dim Control As DevExpress.XtraPrinting.Control.PrintControl = CType(Find(F, "PrintControl1"), DevExpress.XtraPrinting.Control.PrintControl)
+                               Control.PrintingSystem.ExportToCsv(Preview, New DevExpress.XtraPrinting.CsvExportOptions())
+                               F.Close()
+                           End Sub)
+        Report.RunReport(Framework.CurrentACTOLEDB2, Framework.CurrentDatabase, File, Data.SecurityRoles.Administrator, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Impact, Nothing)
+        Assert.Equal({"Contact,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Lee Carter,Riverton", "Pat Nguyen,Lakeside", "Sam Ortiz,Riverton"}, IO.File.ReadAllLines(Preview))
+    End Sub
+
+    ''' <summary>The designer opens a report on the sample database: its data source holds the columns of its query.</summary>
+    <Fact>
+    Public Sub DesignerOpensAReportWithItsQueryColumns()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim File As String = NewReport(Framework, "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_PHONE FROM CONTACT")
+        Dim Saved As New XtraReportACT()
+        Saved.LoadLayout(File)
+        Saved.ReportPath = File
+        Saved.CurrentConnectionString = Framework.CurrentACTOLEDB2
+        Saved.CurrentDatabase = Framework.CurrentDatabase
+        Using Designer As New frmReportDesigner(Saved, Data.SecurityRoles.Administrator, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Impact, False)
+            Designer.Show()
+            Dim Source As DataSet = CType(Saved.DataSource, DataSet)
+            Assert.Equal({"Contact", "BUSINESS_PHONE"}, Source.Tables(0).Columns.Cast(Of DataColumn).Select(Function(C) C.ColumnName).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The report designer program logs on through its log-on window (as Log On does, behind its trial check) with ACT!'s
+    ''' OLE DB provider: it takes the user's role from My Record (Administrator) and lists the reports of the database's
+    ''' supplemental folder (the one its preferences name for the database).
+    ''' </summary>
+    <Fact>
+    Public Sub ReportDesignerProgramLogsOnAndListsTheReports()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim DataFile As String = New System.Data.Common.DbConnectionStringBuilder() With {.ConnectionString = Framework.CurrentACTOLEDB2}("Data Source").ToString()
+        Dim Supplemental As String = Path.Combine(Path.GetTempPath(), "sup-" & Guid.NewGuid().ToString("N")) & "\"
+        Directory.CreateDirectory(Supplemental & "Gallanex\ReportsX")
+        Report.CreateReport(Framework.CurrentACTOLEDB2, ReportType.Table, "CONTACT", "SELECT CONTACT.CONTACT FROM CONTACT", Framework.CurrentDatabase, Supplemental & "Gallanex\ReportsX\Contacts.repx", "", "Alex Reed", Data.SecurityRoles.AllUsers, "Sales", True)
+        Using Designer As New Gallanex.UI.ReportDesigner.frmImpactReportDesigner()
+            Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Designer.GetType().GetMethod("LoadPreferences", Flags).Invoke(Designer, Nothing)
+            ' The supplemental folder the user picked for the database before (the data file names no server).
+            CType(Designer.GetType().GetField("PreferencesStandAlone", Flags).GetValue(Designer), Preferences_StandAlone).SetValue("SuppFolderPath.", Supplemental)
+            OnWindow("frmLogin", Sub(F)
+                                     Find(F, "UsernameTextBox").Text = "Alex Reed"
+                                     CType(Find(F, "uiBtnOK"), Button).PerformClick()
+                                 End Sub)
+            Designer.GetType().GetMethod("ACTLogin", Flags).Invoke(Designer, {DataFile, ""})
+            Assert.Equal(Data.SecurityRoles.Administrator, Designer.GetType().GetField("CurrentSecurityRole", Flags).GetValue(Designer))
+            Dim Grid As Janus.Windows.GridEX.GridEX = CType(Find(Designer, "GridExReports"), Janus.Windows.GridEX.GridEX)
+            Assert.Equal(1, Grid.RowCount)
+        End Using
+    End Sub
+
+End Class
