@@ -303,14 +303,23 @@ namespace OleDbProviders
 
         private static string Declare(string type) { return type + (type == "TEXT" || type == "GUID" ? " COLLATE NOCASE" : ""); }
 
-        private static void Run(SqliteConnection db, string sql, params object[] values)
+        /// <summary>A command of the database with its text and its positional ('?') parameters' values.</summary>
+        internal static DbCommand Command(DbConnection db, string sql, params object[] values)
         {
-            using (SqliteCommand c = db.CreateCommand())
+            DbCommand c = db.CreateCommand();
+            c.CommandText = sql;
+            foreach (object v in values)
             {
-                c.CommandText = sql;
-                foreach (object v in values) c.Parameters.Add(new SqliteParameter { Value = v });
-                c.ExecuteNonQuery();
+                DbParameter p = c.CreateParameter();
+                p.Value = v;
+                c.Parameters.Add(p);
             }
+            return c;
+        }
+
+        internal static void Run(DbConnection db, string sql, params object[] values)
+        {
+            using (DbCommand c = Command(db, sql, values)) c.ExecuteNonQuery();
         }
 
         private static void Create(SqliteConnection db, Table t)

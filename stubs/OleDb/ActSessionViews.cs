@@ -10,34 +10,11 @@ namespace OleDbProviders
 {
     internal static class ActSessionViews
     {
-        private static void Run(DbConnection db, string sql, params object[] values)
-        {
-            using (DbCommand c = db.CreateCommand())
-            {
-                c.CommandText = sql;
-                foreach (object v in values)
-                {
-                    DbParameter p = c.CreateParameter();
-                    p.Value = v;
-                    c.Parameters.Add(p);
-                }
-                c.ExecuteNonQuery();
-            }
-        }
+        private static void Run(DbConnection db, string sql, params object[] values) { ActDatabase.Run(db, sql, values); }
 
         private static object Scalar(DbConnection db, string sql, params object[] values)
         {
-            using (DbCommand c = db.CreateCommand())
-            {
-                c.CommandText = sql;
-                foreach (object v in values)
-                {
-                    DbParameter p = c.CreateParameter();
-                    p.Value = v;
-                    c.Parameters.Add(p);
-                }
-                return c.ExecuteScalar();
-            }
+            using (DbCommand c = ActDatabase.Command(db, sql, values)) return c.ExecuteScalar();
         }
 
         internal static DbConnection Create(string provider, DbConnection db, string dataFile, string userName)
