@@ -39,6 +39,7 @@ Public Class ImpactReportDesignerTests
             Assert.True(designer.Visible)
             designer.Dispose()
         End Using
+        CloseOpeningReportWindows()
         Directory.Delete(folder, True)
     End Sub
 
@@ -80,6 +81,24 @@ Public Class ImpactReportDesignerTests
         Directory.CreateDirectory(folder)
         Return folder
     End Function
+
+    ''' <summary>
+    ''' The designer shows its "Opening report." window on a thread of its own while it opens a report, and aborts that
+    ''' thread after; under Mono the abort can miss the window's message loop, whose thread then keeps the test host from
+    ''' ending. A window left open is closed on its own thread.
+    ''' </summary>
+    Friend Shared Sub CloseOpeningReportWindows()
+        Dim Until As Date = Now.AddSeconds(3)
+        Do
+            For Each Window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) TypeOf F Is Gallanex.Common.Utilities.frmProgressBar).ToList()
+                Try
+                    Window.BeginInvoke(New MethodInvoker(AddressOf Window.Close))
+                Catch ex As Exception
+                End Try
+            Next
+            Threading.Thread.Sleep(100)
+        Loop While Now < Until
+    End Sub
 
     Private Shared Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, value)

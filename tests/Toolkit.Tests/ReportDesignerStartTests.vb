@@ -35,6 +35,7 @@ Public Class ReportDesignerStartTests
             Assert.True(Open.Visible)
             Open.Dispose()
         End Using
+        ImpactReportDesignerTests.CloseOpeningReportWindows()
         Directory.Delete(Path.GetDirectoryName(DataFile), True)
     End Sub
 
