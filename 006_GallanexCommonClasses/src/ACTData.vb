@@ -85,7 +85,6 @@ Public Class ACTData
         ActContactContact = 100
         ActHistory = 101
         ActNote = 102
-        ActProgram = 103
         Company = 104
         Contact = 105
         Contact_Contact = 106
@@ -107,6 +106,7 @@ Public Class ACTData
         Companies = 121
         Notes = 122
         CustomEntity = tCustomSubEntity ' the custom table of the plug-in's view (the view binds its records under this name)
+        ActProgram = tCustomSubEntity ' the custom table of the plug-in's detail tab (usrTabControlGeneric passes this name; declared here, Mono still names 112 CustomEntity)
         Custom = 124
         Histories = 125
         SubEntity = 126

@@ -94,8 +94,30 @@ Public Class DashboardBaseGallanex
                 Case ComponentStyle.Pivot : RefreshPivotLayout()
                 Case ComponentStyle.Guage, ComponentStyle.Gauge : RefreshguageLayout()
             End Select
+            If ComponentStyle = ComponentStyle.Chart Then Charts.AddDefaultSeries(usrDashboard.ChartControl1, TableName)
+            RefreshData()
         Catch ex As Exception
             LogError.Write(ex, "DashboardBaseGallanex:InitializeDashboard")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the records the settings name (usrDashboardGeneric's Datatable "comes from a statement executed in the
+    ''' dashboardbase"): the designer's query, else the statement of its date range, date field (none chosen: the
+    ''' settings' default date field), filter, record managers and cleared-activities option. The statement becomes
+    ''' the panel's SQLSelectStatment, which it reads, as its Refresh command does.
+    ''' </summary>
+    Public Sub RefreshData()
+        Try
+            If usrDashboard Is Nothing OrElse _Preferences Is Nothing Then Exit Sub
+            Dim statement As String = _Preferences.GetValue("QueryString")
+            Dim DateField As String = _Preferences.GetValue("Filter.DateRangeField")
+            If String.IsNullOrEmpty(DateField) Then DateField = _Preferences.GetValue("Filter.CurrentDateField")
+            If String.IsNullOrEmpty(statement) Then statement = Gallanex.Common.Data.SQL.GetDashboardSQLStatement(HostFramework, TableName, String.Empty, _Preferences.GetValue("Filter.CurrentDateRange"), _Preferences.GetValue("Filter.FilterString"), String.Empty, _Preferences.GetValue("Filter.RecordManagers"), DateField, _Preferences.GetValue("Filter.CurrentDateRangeStart"), _Preferences.GetValue("Filter.CurrentDateRangeEnd"), _Preferences.GetValue("ACTIVITY.ShowCleared") = "TRUE")
+            usrDashboard.SQLSelectStatment = statement
+            usrDashboard.RefreshData()
+        Catch ex As Exception
+            LogError.Write(ex, "DashboardBaseGallanex:RefreshData")
         End Try
     End Sub
 

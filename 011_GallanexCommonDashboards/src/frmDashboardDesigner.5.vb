@@ -258,8 +258,8 @@ Partial Public Class frmDashboardDesigner
 
     Private Sub BindDateRange(ByVal SetHandlerOnStartUp As Boolean)
         Try
-            ' Date ranges are built only in the Normal and DateRange design modes.
-            If Me.DesignModeDashboard = DesignModeDashboard.Normal Or Me.DesignModeDashboard = DesignModeDashboard.DateRange Then
+            ' Date ranges are built in the Normal and DateRange design modes and in the modes whose window shows the filters.
+            If Me.DesignModeDashboard = DesignModeDashboard.Normal Or Me.DesignModeDashboard = DesignModeDashboard.DateRange Or Me.DesignModeDashboard = DesignModeDashboard.DashboardDesigner Or Me.DesignModeDashboard = DesignModeDashboard.FilterDashboard Then
 
                 Me.LoadXMLFile_DateRangeDefaults()
                 Me.AryDatesRange = New System.Collections.ArrayList

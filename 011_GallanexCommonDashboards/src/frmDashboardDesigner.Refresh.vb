@@ -10,8 +10,10 @@ Partial Public Class frmDashboardDesigner
     ''' <summary>
     ''' Reads the dashboard's records again with the designer's settings and shows them in the component being
     ''' designed: an external dashboard's statement on its own connection; else the designer's query, or (none set)
-    ''' the statement built from the date range, date field, filter, record managers and cleared-activities option,
-    ''' as Open Query builds it. With DeferUpdate (the Defer update box) nothing is read: Update Dashboard does it.
+    ''' the statement built from the date range (All Dates, the list's first row, while none is chosen), date field (none
+    ''' chosen: the settings' default date field), filter, record managers and cleared-activities option, as Open
+    ''' Query builds it. The first records read give the hidden grid its columns, and the date field list its fields.
+    ''' With DeferUpdate (the Defer update box) nothing is read: Update Dashboard does it.
     ''' </summary>
     Private Sub RefreshDashboard(ByVal DeferUpdate As Boolean)
         If DeferUpdate Then Return
@@ -23,13 +25,15 @@ Partial Public Class frmDashboardDesigner
             Else
                 Dim statement As String = QueryString
                 If String.IsNullOrEmpty(statement) Then
-                    Dim DateRangeFilterCondition As String = "Current Month"
+                    Dim DateRangeFilterCondition As String = "All Dates"
                     If GridEX_DateRange.GetRow IsNot Nothing Then
                         DateRangeFilterCondition = CType(GridEX_DateRange.GetRow.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString
                     End If
                     Dim FieldDate As String = String.Empty
                     If cboDateFields.SelectedItem IsNot Nothing Then
                         FieldDate = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.None, TableName, CType(cboDateFields.SelectedItem, ObjectNamed).Value.ToString, Nothing, False, Nothing)
+                    ElseIf PreferencesDashboard IsNot Nothing Then
+                        FieldDate = PreferencesDashboard.GetValue("Filter.CurrentDateField")
                     End If
                     Dim RangeStart As String = CurrentDateRangeStart
                     Dim RangeEnd As String = CurrentDateRangeEnd
@@ -42,6 +46,10 @@ Partial Public Class frmDashboardDesigner
                 table = SQL.getSQLDataTable(HostFramework, GallanexEnumorators.EntityDataMode.Production, statement, TableName)
             End If
             DataSource = table
+            If GridEX.RootTable Is Nothing OrElse GridEX.RootTable.Columns.Count = 0 Then
+                GridEX.SetDataBinding(DataSource, "")
+                PopulateDateFieldsGeneric()
+            End If
 
             Select Case EntityDashboardMode
                 Case GallanexEnumorators.ComponentStyle.Chart

@@ -452,6 +452,7 @@ Public Class usrDashboardGeneric
                         Me.DashboardBaseGallanex.RefreshguageLayout()
                     Case ComponentStyle.None
                 End Select
+                Me.DashboardBaseGallanex.RefreshData()
             End If
         Catch ex As Exception
             LogError.Write(ex, "DashboardDesign")

@@ -216,7 +216,7 @@ Partial Public Class MergeDocuments
 
         Select Case FileExt.ToUpper
             Case ".WPA", ".TPL"
-                MessageBox.Show("WPA not supported in Impact 11." & vbCr & vbCr, "Impact")
+                DocumentOpenWithVerb(DocumentNameAndPath, cContact)
                 Return
 
             Case ".DOC", ".RTF", ".ADT"
@@ -353,6 +353,13 @@ Partial Public Class MergeDocuments
 
     Public Function MergeTemplate(oWord As Object, ByVal sTemplate As String, ByVal sTempFilePath As String, ByVal sTempFileName As String, ByVal sTempFileExtension As String, AutoExpandWordTable As Boolean, ByVal PreferencesPrint As PreferencesDataSet, ByVal lMergeFields As Boolean, ByVal SaveRTF As Boolean, ShowProgressBar As Boolean) As String
         Try
+            ' With ACT!'s word processor the user's default, the template merges in the text control (015's MergeTemplate).
+            Dim sDefaultWordProcessor As String = HostFramework.Preferences.UserPreferences.GetStringValue("General/DefaultWordProcessor")
+            If sDefaultWordProcessor = "ACT! Word Processor" Or sDefaultWordProcessor = "ACT" Then
+                Dim mergeACT As String = MergeTemplateACT(sTemplate, sTempFilePath, sTempFileName, sTempFileExtension, PreferencesPrint)
+                ProgressBarClose()
+                Return mergeACT
+            End If
             Dim mergeTempl As String = MergeTemplateWORD(oWord, sTemplate, sTempFilePath, sTempFileName, sTempFileExtension, AutoExpandWordTable, PreferencesPrint, lMergeFields, SaveRTF, ShowProgressBar)
             ' The progress bar is closed on both success and failure. Throw rethrows the
             ' exception with its original stack.

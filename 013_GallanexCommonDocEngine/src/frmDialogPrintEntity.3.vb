@@ -424,7 +424,8 @@ Partial Public Class frmDialogPrintEntity
                     Case 0
                         docAction = DocumentAction.CreateNewActivity
                     Case 1
-                        docAction = DocumentAction.CreateAndComplete
+                        ' the list's "Open document" (015's "Edit Document": the merged document opens)
+                        docAction = DocumentAction.Open
                     Case 2
                         docAction = DocumentAction.Email
                     Case 3

@@ -178,9 +178,9 @@ Partial Public Class frmDialogPrintEntity
             Dim TemplateNameAndPath As String = TemplateLocation & Me.lstTemplates.SelectedItem.value.ToString
 
 
-            ' TPL templates cannot be edited from here, so only the message is shown.
+            ' TPL templates open in the document engine's editor, as 015's copy of this handler opens them.
             If TemplateExtensions.ToUpper = "TPL" Then
-                MessageBox.Show("TPL not supported in Impact 11." & vbCr & vbCr, "Impact")
+                MergeDocuments.TemplateOpenWithVerb(TemplateNameAndPath, CurrentContact, "Custom-" & Me.EntityName)
             Else
                 If TemplateNameAndPath.ToUpper.EndsWith("REPX") Then
                     ' Reports always open from the workgroup ReportsX folder, whichever template
@@ -494,7 +494,7 @@ Partial Public Class frmDialogPrintEntity
                         uiBtnDuplicate.Enabled = False
                     End If
 
-                ElseIf lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOC") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOCX") Then
+                ElseIf lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOC") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOCX") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith("." & TemplateExtensions) Then
 
 
                     Dim TemplateLocation As String = String.Empty

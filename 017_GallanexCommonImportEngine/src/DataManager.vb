@@ -115,7 +115,7 @@ Public Class DataManager
 
         Dim strSheetName As String = GetSheetName(strFilePath, 1)
         If strSheetName Is Nothing Then Return Nothing
-        Dim dt As DataTable = getDataFromXLSXSQL(strFilePath, strSheetName, hasHeaders, String.Format("SELECT * FROM [{0}]", strSheetName.Replace("]", "")))
+        Dim dt As DataTable = getDataFromXLSXSQL(strFilePath, strSheetName, hasHeaders, String.Format("SELECT * FROM [{0}$]", strSheetName.Replace("]", "")))
         If dt Is Nothing Then Return Nothing
         Dim ds As New DataSet
         ds.Tables.Add(dt)
@@ -124,7 +124,7 @@ Public Class DataManager
     End Function
 
     ''' <summary>
-    ''' The name (as the provider gives it, e.g. "Sheet1$") of the workbook's sheet at that position,
+    ''' The name ("Sheet1": the provider's "$" left off, as its readers add it) of the workbook's sheet at that position,
     ''' counted from 1. Written from its caller (Classes' wzdDropdownCascade): no folder holds it. Nothing
     ''' when the workbook has no such sheet or cannot be read (an error box says why).
     ''' </summary>
@@ -135,7 +135,7 @@ Public Class DataManager
                 myConn.Open()
                 Dim sheets As DataTable = myConn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, Nothing)
                 If sheets Is Nothing OrElse intSheetNumber < 1 OrElse intSheetNumber > sheets.Rows.Count Then Return Nothing
-                Return sheets.Rows(intSheetNumber - 1)("TABLE_NAME").ToString
+                Return sheets.Rows(intSheetNumber - 1)("TABLE_NAME").ToString.TrimEnd("$"c)
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Import", MessageBoxButtons.OK, MessageBoxIcon.Error)

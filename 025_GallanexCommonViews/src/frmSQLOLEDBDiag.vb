@@ -455,7 +455,7 @@ Public Class frmSQLOLEDBDiag
 
     Private Function getSQLGuids(ByVal SelectCommand As String) As ArrayList
         Try
-            Return Gallanex.Common.Data.SQL.getSQLGuids(Me.HostFramework, Gallanex.Common.Utilities.GallanexEnumorators.EntityDataMode.UnknownEntities, SelectCommand, -1)
+            Return Gallanex.Common.Data.SQL.getSQLGuids(Me.HostFramework, Gallanex.Common.Utilities.GallanexEnumorators.EntityDataMode.ACTOLEDB2, SelectCommand, -1)
         Catch ex As System.Exception
             ' Returning Nothing tells the caller the query failed. The message and the upper-cased
             ' select are left in DiagResultString for the results cell.
@@ -466,7 +466,7 @@ Public Class frmSQLOLEDBDiag
 
     Private Function getSQLDataSet(ByVal SelectCommand As String) As System.Data.DataSet
         Try
-            Return Gallanex.Common.Data.SQL.getSQLDataSet(Me.HostFramework, Gallanex.Common.Utilities.GallanexEnumorators.EntityDataMode.UnknownEntities, SelectCommand)
+            Return Gallanex.Common.Data.SQL.getSQLDataSet(Me.HostFramework, Gallanex.Common.Utilities.GallanexEnumorators.EntityDataMode.ACTOLEDB2, SelectCommand)
         Catch ex As System.Exception
             DiagResultString = ex.Message & Chr(13) & "Select = '" & SelectCommand.ToUpper & "'"
             Return Nothing

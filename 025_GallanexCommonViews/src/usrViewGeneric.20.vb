@@ -210,11 +210,15 @@ Partial Public Class usrViewGeneric
                         Case ACTTableName.ClosedOpportunityInfo
                             oDSEntitySubItems = GetCustomTableDataSet()
 
-                        Case ACTTableName.HistoriesInfo
+                        Case ACTTableName.HistoriesInfo, ACTTableName.tHistory, ACTTableName.tNote
                             oDSEntitySubItems = GetCustomTableDataSet()
 
                         Case ACTTableName.SourceInfo
                             oDSEntitySubItems = GetCustomTableDataSet()
+
+                        Case ACTTableName.CustomEntity
+                            ' A custom table's detail tab: its parent's items.
+                            If EntityViewMode = EntityViewMode.TabMode Then oDSEntitySubItems = GetCustomTableDataSet()
 
                     End Select
 

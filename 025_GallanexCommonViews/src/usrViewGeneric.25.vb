@@ -355,9 +355,9 @@ Partial Public Class usrViewGeneric
                         OpportunityEdit()
                     Case ACTData.ACTTableName.Activity
                         ActivityEdit()
-                    Case ACTData.ACTTableName.History
+                    Case ACTData.ACTTableName.History, ACTData.ACTTableName.tHistory
                         HistoryEdit()
-                    Case ACTData.ACTTableName.Note
+                    Case ACTData.ACTTableName.Note, ACTData.ACTTableName.tNote
                         NoteEdit()
                     Case ACTData.ACTTableName.SubEntity
                         Dim cSubEntityItem As CustomSubEntityGallanex = Me.GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow(usrGridExGeneric.GridEX.Row))

@@ -419,10 +419,17 @@ Public Class GallanexEnumorators
     ''' member names.
     ''' </summary>
     Public Enum ParentEntity As Integer
+        ' The vbcpe_ names are the same flags under the names the detail-tab check reads. Mono names
+        ' a value by the member its binary search meets in declaration order (the second of each
+        ' pair for 1, 2, 4, the first for 8), so this order keeps ToString on the plain names.
+        vbcpe_Contact = Contact
         Contact = 1
+        vbcpe_Group = Group
         Group = 2
+        vbcpe_Company = Company
         Company = 4
         Opportunity = 8
+        vbcpe_Opportunity = Opportunity
         ' Members the callers in the project's folders use that no folder declared; new values,
         ' none equal to an existing member's.
         AccountManager = 16
@@ -454,10 +461,6 @@ Public Class GallanexEnumorators
         RelationshipGroup = 432
         TBL_Activity = 448
         Undefined = 464
-        vbcpe_Company = 480
-        vbcpe_Contact = 496
-        vbcpe_Group = 512
-        vbcpe_Opportunity = 528
     End Enum
 
     Public Enum EntityViewMode As Integer
@@ -752,7 +755,6 @@ Public Class GallanexEnumorators
         SubEntityListMode = 287
         SubEntityListTimeline = 288
         SubEntityListViewer = 289
-        SubGrid = 290
         SubView = 291
         Summary = 292
         System = 293
@@ -760,6 +762,8 @@ Public Class GallanexEnumorators
         TabbedActivity = 295
         TabColumnProject = 296
         TabMode = 297
+        ' The custom table's detail tab (usrTabControlGeneric) lists in tab mode; declared after it, Mono names 297 TabMode.
+        SubGrid = TabMode
         tabProject = 298
         TabularView = 299
         TabView = 300
@@ -832,10 +836,16 @@ Public Class GallanexEnumorators
     ''' </summary>
     Public Enum EntityTabMode As Integer
         None = 0
+        ' The vbctm_ names are the detail tabs' parents under the names the main plug-in passes; in
+        ' this order Mono still names 1, 2, 4 and 8 by the plain members.
         Contact = 1
+        vbctm_ContactDetail = Contact
+        vbctm_GroupDetail = Group
         Group = 2
         Company = 4
+        vbctm_CompanyDetail = Company
         Opportunity = 8
+        vbctm_OpportunityDetail = Opportunity
         Project = 16
         ' Members the callers in the project's folders use that no folder declared; new values,
         ' none equal to an existing member's.
@@ -1006,10 +1016,6 @@ Public Class GallanexEnumorators
         tpTabsInDialog = 5280
         Unknown = 5312
         User = 5344
-        vbctm_CompanyDetail = 5376
-        vbctm_ContactDetail = 5408
-        vbctm_GroupDetail = 5440
-        vbctm_OpportunityDetail = 5472
         View_Content_Company = 5504
         View_Content_Contact = 5536
         View_Content_Groups = 5568

@@ -1,7 +1,7 @@
 // Stands in for ACT!'s OLE DB reporting provider (ACTOLEDB2.1, ACTOLEDB.2): the database of the ACT! stand-in, its
 // data file (Data Source) as it stands when the connection opens, loaded into an SQLite database in memory as the
 // reporting views the add-ons' SQL names. Each record type is a table (CONTACT, COMPANY, "GROUP", OPPORTUNITY,
-// ACTIVITY, HISTORY, NOTE, PRODUCT_SERVICE, the custom tables ...) keyed <TABLE>ID, with a column for each of its
+// ACTIVITY, HISTORY, NOTE, PRODUCT_SERVICE (also the view PRODUCT), the custom tables ...) keyed <TABLE>ID, with a column for each of its
 // fields (upper case; also under its display name and alias where the Field rows give one; NULL where a record holds
 // no value); the stand-in's lists of linked records (ContactIDs, ...) are link tables (GROUP_CONTACT, CONTACT_HISTORY,
 // COMPANY_CONTACT, ...); ACT_COLUMNS lists the tables' columns.
@@ -28,11 +28,20 @@ namespace OleDbProviders
             { "Contact", new[] { "FullName", "COMPANYNAME", "BUSINESS_PHONE", "BUSINESS_EMAIL", "BUSINESS_CITY" } },
             { "Company", new[] { "Name", "Phone", "City", "ParentCompanyID:KEYID" } },
             { "Group", new[] { "Name", "Description", "ParentGroupID:KEYID" } },
-            { "Opportunity", new[] { "Name", "Stage", "Amount:CURRENCY", "ContactID:KEYID" } },
+            { "Opportunity", new[] { "Name", "Stage", "Amount:CURRENCY", "ContactID:KEYID", "Probability:NUMBER", "EstimatedCloseDate:DATETIME", "ActualCloseDate:DATETIME" } },
             { "Activity", new[] { "TypeName", "Priority", "StartTime:DATETIME", "EndTime:DATETIME", "Regarding", "Details", "Location",
                                   "IsCleared:YESNO", "IsAlarmed:YESNO", "IsTimeless:YESNO", "IsPrivate:YESNO", "OrganizerID:KEYID" } },
             { "History", new[] { "Regarding", "StartTime:DATETIME", "EndTime:DATETIME", "Details", "HistoryTypeID:NUMBER", "IsPrivate:YESNO", "Attachment" } },
             { "Note", new[] { "Text", "DisplayDate:DATETIME", "NoteTypeID:NUMBER", "IsPrivate:YESNO", "CreatedByID:KEYID", "ManagerID:KEYID" } },
+        };
+
+        /// <summary>The columns of ACT!'s reporting views that hold a stand-in field under another name (view column=field).</summary>
+        private static readonly Dictionary<string, string[]> Reporting = new Dictionary<string, string[]>
+        {
+            { "Opportunity", new[] { "TOTAL=AMOUNT", "ESTIMATED_CLOSE_DATE=ESTIMATEDCLOSEDATE", "ACTUAL_CLOSE_DATE=ACTUALCLOSEDATE" } },
+            { "History", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME", "PRIVATE=ISPRIVATE" } },
+            { "Note", new[] { "NOTE=TEXT", "NOTE_DATE=DISPLAYDATE", "PRIVATE=ISPRIVATE" } },
+            { "Product", new[] { "PRODUCT=NAME", "CODE=ITEMNUMBER", "CREATE_DATE=CREATED", "EDIT_DATE=EDITED" } },
         };
 
         private class Table
@@ -110,7 +119,7 @@ namespace OleDbProviders
                             string other = name.Substring(0, name.Length - 3);
                             if (id != null && value != null)
                                 foreach (string o in value.Split(new[] { ',', ';' }, StringSplitOptions.RemoveEmptyEntries))
-                                    AddLink(links, source, id, other, o.Trim());
+                                    AddLink(links, source, id, other, o.Trim(), custom);
                             continue;
                         }
                         row[name.ToUpperInvariant()] = value;
@@ -201,6 +210,38 @@ namespace OleDbProviders
                     if (r.TryGetValue("EDITED", out v) || r.TryGetValue("EDITDATE", out v)) r["EDIT_DATE"] = v;
                 }
             }
+            // The reporting views' columns: fields under ACT!'s names, a history's type by name and length in minutes, an
+            // opportunity's weighted total.
+            var historyTypes = root.Elements("HistoryType").Where(h => h.Element("ID") != null && h.Element("Name") != null)
+                .ToDictionary(h => h.Element("ID").Value.Trim(), h => h.Element("Name").Value);
+            foreach (var view in Reporting)
+            {
+                Table t;
+                if (!tables.TryGetValue(view.Key, out t)) continue;
+                foreach (string[] p in view.Value.Select(c => c.Split('=')))
+                {
+                    AddColumn(t, p[0]);
+                    string type;
+                    if (t.ActTypes.TryGetValue(p[1], out type)) t.ActTypes[p[0]] = type;
+                    foreach (var r in t.Rows) { string v; r.TryGetValue(p[1], out v); r[p[0]] = v; }
+                }
+                if (view.Key == "History") { AddColumn(t, "HISTORY_TYPE"); AddColumn(t, "DURATION"); t.ActTypes["DURATION"] = "NUMBER"; }
+                if (view.Key == "Opportunity") { AddColumn(t, "WEIGHTED_TOTAL"); t.ActTypes["WEIGHTED_TOTAL"] = "CURRENCY"; }
+                foreach (var r in t.Rows)
+                {
+                    string a, b, name;
+                    DateTime start, end;
+                    decimal total, probability;
+                    if (view.Key == "Opportunity" && r.TryGetValue("AMOUNT", out a) && r.TryGetValue("PROBABILITY", out b)
+                        && decimal.TryParse(a, NumberStyles.Number, CultureInfo.InvariantCulture, out total) && decimal.TryParse(b, NumberStyles.Number, CultureInfo.InvariantCulture, out probability))
+                        r["WEIGHTED_TOTAL"] = Math.Round(total * probability / 100m, 2).ToString(CultureInfo.InvariantCulture);
+                    if (view.Key != "History") continue;
+                    if (r.TryGetValue("HISTORYTYPEID", out a) && a != null && historyTypes.TryGetValue(a.Trim(), out name)) r["HISTORY_TYPE"] = name;
+                    if (r.TryGetValue("STARTTIME", out a) && r.TryGetValue("ENDTIME", out b) && DateTime.TryParse(a, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind, out start)
+                        && DateTime.TryParse(b, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind, out end))
+                        r["DURATION"] = ((int)(end - start).TotalMinutes).ToString(CultureInfo.InvariantCulture);
+                }
+            }
             foreach (Table t in tables.Values)
             {
                 // The names ACT!'s views give a record's name and dates.
@@ -213,6 +254,8 @@ namespace OleDbProviders
             }
             foreach (var link in links) CreateLink(db, link.Key, link.Value);
             CreateColumns(db, tables.Values);
+            // the products also as ACT!'s PRODUCT view, keyed PRODUCTID
+            if (tables.ContainsKey("Product")) Run(db, "CREATE VIEW PRODUCT AS SELECT PRODUCT_SERVICE.*, PRODUCTSERVICEID AS PRODUCTID FROM PRODUCT_SERVICE");
         }
 
         private static string Source(Dictionary<string, Table> tables, Table t) { return tables.First(p => p.Value == t).Key; }
@@ -243,11 +286,12 @@ namespace OleDbProviders
             if (!t.Columns.Contains(column, StringComparer.OrdinalIgnoreCase) && !string.Equals(column, t.Key, StringComparison.OrdinalIgnoreCase)) t.Columns.Add(column);
         }
 
-        /// <summary>A link between two records, in the link table named after both types in ACT!'s order.</summary>
-        private static void AddLink(Dictionary<string, List<string[]>> links, string type, string id, string otherType, string otherId)
+        /// <summary>A link between two records, in the link table named after both types in ACT!'s order (a custom
+        /// table's after its parent's: CONTACT_PROJECTS).</summary>
+        private static void AddLink(Dictionary<string, List<string[]>> links, string type, string id, string otherType, string otherId, bool custom = false)
         {
             string a = type, b = otherType, ida = id, idb = otherId;
-            int ra = Array.IndexOf(Entities, a), rb = Array.IndexOf(Entities, b);
+            int ra = custom ? Entities.Length : Array.IndexOf(Entities, a), rb = Array.IndexOf(Entities, b);
             if (ra < 0 || rb < 0) return;
             if (ra > rb) { a = otherType; b = type; ida = otherId; idb = id; }
             string name = a.ToUpperInvariant() + "_" + b.ToUpperInvariant();

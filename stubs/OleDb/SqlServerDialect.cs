@@ -1,6 +1,6 @@
 // Stands in for the SQL Server dialect ACT!'s reporting provider takes (its database is SQL Server): rewrites the
 // forms the add-ons' queries use into SQLite's where SQLite has no function of the same name and syntax: TOP n (as
-// LIMIT n), ISNULL, LEN, LEFT/RIGHT, string +, N'..', WITH (NOLOCK), and the date part / type arguments of DATEADD,
+// LIMIT n), ISNULL, LEN, LEFT/RIGHT, string +, N'..', WITH (NOLOCK), the table GROUP named bare, and the date part / type arguments of DATEADD,
 // DATEDIFF, DATEPART, DATENAME and CONVERT (as strings, for the functions SqlServerFunctions registers).
 // Brackets and the other functions (GETDATE, CHARINDEX, YEAR ...) are SQLite's or registered.
 using System;
@@ -158,6 +158,8 @@ namespace OleDbProviders
                         int close = h < 0 ? -1 : Next(t, h + 1);
                         if (h >= 0 && t[h].Is("NOLOCK") && close >= 0 && t[close].Value == ")") { i = close; continue; }
                     }
+                    // the GROUP table named bare (not GROUP BY), as ACT!'s provider takes it
+                    if (k.Is("GROUP") && (next == null || !next.Is("BY"))) { output.Append("\"GROUP\""); continue; }
                 }
                 if (k.Kind == Kind.Symbol)
                 {

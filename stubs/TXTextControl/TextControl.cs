@@ -288,6 +288,7 @@ namespace TXTextControl
                 f.Start = (int)num(n, "Start");
                 f.Length = (int)num(n, "Length");
                 f.Text = lastText.Substring(System.Math.Min(f.Start, lastText.Length), System.Math.Max(0, System.Math.Min(f.Length, lastText.Length - f.Start)));
+                f.Owner = this;
                 TextFields.Items.Add(f);
             }
             foreach (System.Xml.XmlNode n in root.SelectNodes("DocumentTarget"))
@@ -304,6 +305,17 @@ namespace TXTextControl
                 if (atEdges ? (position >= f.Start && position <= f.Start + f.Length) : (position > f.Start && position < f.Start + f.Length)) return f;
             }
             return null;
+        }
+
+        /// <summary>Puts the text in place of the field's text; the field holds the new text.</summary>
+        internal void ReplaceField(TextField field, string value)
+        {
+            int start = System.Math.Min(field.Start, TextLength);
+            Select(start, System.Math.Max(0, System.Math.Min(field.Length, TextLength - start)));
+            SelectedText = value;
+            field.Start = start;
+            field.Length = value.Length;
+            field.SetText(value);
         }
 
         private string lastText = "";
@@ -332,7 +344,7 @@ namespace TXTextControl
                 int ne = end > oldEnd ? end + delta : newEnd;
                 f.Start = System.Math.Max(0, ns);
                 f.Length = System.Math.Max(0, System.Math.Min(now.Length, ne) - f.Start);
-                f.Text = now.Substring(f.Start, f.Length);
+                f.SetText(now.Substring(f.Start, f.Length));
                 changed.Add(f);
             }
             if (Tables != null)

@@ -24,14 +24,15 @@ namespace TXTextControl
             owner.SelectedText = textField.Text ?? "";
             textField.Start = start;
             textField.Length = (textField.Text ?? "").Length;
+            textField.Owner = owner;
             Items.Add(textField);
             return true;
         }
 
         /// <summary>Ends the field; its text stays in the document.</summary>
-        public void Remove(TextField textField) { Items.Remove(textField); }
+        public void Remove(TextField textField) { Items.Remove(textField); textField.Owner = null; }
 
-        internal void Clear() { Items.Clear(); }
+        internal void Clear() { foreach (var f in Items) f.Owner = null; Items.Clear(); }
 
         public System.Collections.Generic.IEnumerator<TextField> GetEnumerator() { return Items.GetEnumerator(); }
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return GetEnumerator(); }

@@ -57,6 +57,17 @@ Public Class LicensedViewsTests
     End Sub
 
     ''' <summary>
+    ''' In the Full mode a custom table of contacts (switched on) joins the contact detail view with its tab, which lists
+    ''' the current contact's items and not another contact's.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomTableTabJoinsContactDetailWithTheContactsItems()
+        Dim Noted As String()() = Run("Full", "tab")
+        Assert.Equal({"Projects"}, Noted(0))
+        Assert.Equal({"Apollo"}, Noted(3))
+    End Sub
+
+    ''' <summary>
     ''' In the Full mode, Contacts › New <table> opens the table's view and its item window; a name typed in the window's
     ''' first field, the window closed: it asks to save (Yes), and the table has one record more.
     ''' </summary>
@@ -219,6 +230,32 @@ Public Class LicensedHand
                     Shown.Add(Item.Text & ":" & If(View IsNot Nothing AndAlso View.Visible AndAlso View.Parent Is App, View.EntityName, ""))
                     If View IsNot Nothing Then View.Hide()
                 Next
+            ElseIf Job = "tab" Then
+                Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
+                ' A project of the current contact's and one of another contact's, by their IDs.
+                Dim Projects As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+                For Each Item In {Tuple.Create(App.ApplicationState.CurrentContact, "Apollo"), Tuple.Create(App.ActFramework.Contacts.GetContacts().Cast(Of Act.Framework.Contacts.Contact).First(Function(C) C.ID <> App.ApplicationState.CurrentContact.ID), "Gemini")}
+                    Dim Project As Gallanex.Common.Classes.CustomSubEntityGallanex = Gallanex.Common.Classes.CustomSubEntity.SubEntityItemAdd(App.ActFramework, "PROJECTS", App.ActFramework.Contacts.GetContactAsContactList(Item.Item1), Nothing, Item.Item2)
+                    Project.Update()
+                    Projects(Project.ID.ToString()) = Item.Item2
+                Next
+                Invoke("PreferencesSaved", Nothing)
+                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
+                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS"
+                Dim Was As String = CStr(Preferences.GetValue(Key))
+                Preferences.SetValue(Key, "TRUE")
+                Restore.Add(Sub() Preferences.SetValue(Key, Was))
+                App.UIContactManager.ShowDetailView()
+                Invoke("CustomViewsUpdateUI", Nothing)
+                Dim Tabs As TabControl = CType(Host.Find(App, "Tabs"), TabControl)
+                Dim Page As TabPage = Tabs.TabPages("PROJECTS_GallanexCustomTab")
+                If Page IsNot Nothing Then
+                    Shown.Add(Page.Text)
+                    Tabs.SelectedTab = Page
+                    Host.Pump(1000)
+                    Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(Page, "usrGridExGeneric"), Gallanex.Common.Views.usrGridExGeneric).GridEX
+                    Listed.AddRange(Enumerable.Range(0, Grid.RowCount).Select(Function(I) Projects(CType(Grid.GetRow(I).DataRow, DataRowView)("PROJECTS PROJECTSID").ToString())))
+                End If
             ElseIf Job = "customnew" Then
                 ' A table named as its folder's case-insensitive lookups name it ("Projects"): see the README.
                 Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "Projects", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)

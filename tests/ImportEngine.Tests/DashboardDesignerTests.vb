@@ -2,6 +2,9 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 Imports Gallanex.Common.Dashboards
+Imports DevExpress.XtraCharts
+Imports Janus.Windows.GridEX
+Imports Gallanex.Common.GridEx
 
 Public Class DashboardDesignerTests
 
@@ -31,5 +34,42 @@ Public Class DashboardDesignerTests
             App.Close()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' An administrator designs a new contact chart: in its designer, Select All on the record managers' list and All
+    ''' Dates show the sample contacts in the chart; OK hands the settings to the dashboard, which shows those records,
+    ''' also when it is made anew.
+    ''' </summary>
+    <Fact>
+    Public Sub DesignedChartShowsTheSampleContacts()
+        Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartContact), Host.SampleCopy())
+        Try
+            Dim Component As New DashboardChartContact
+            Dim Shown As Integer = -1
+            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                           Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items("mnuSelectAll").PerformClick()
+                                                                           Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
+                                                                           Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString = "All Dates").Position
+                                                                           Shown = Records(Host.Find(F, "pnlChartControl").Controls.OfType(Of ChartControl)().First())
+                                                                           CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                       End Sub))
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Chart(Component), {EventArgs.Empty})
+            Assert.Equal(5, Shown)
+            Assert.Equal(5, Records(Chart(Component)))
+            Dim Again As New DashboardChartContact With {.ComponentID = Component.ComponentID}
+            Again.InitializeDashboard(True)
+            Assert.Equal(5, Records(Chart(Again)))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    Private Shared Function Chart(ByVal Component As DashboardBaseGallanex) As ChartControl
+        Return CType(Host.Find(Component.GetusrDashboardGeneric, "ChartControl1"), ChartControl)
+    End Function
+
+    Private Shared Function Records(ByVal Chart As ChartControl) As Integer
+        Return If(Chart.DataSource Is Nothing, 0, CType(Chart.DataSource, DataTable).Rows.Count)
+    End Function
 
 End Class

@@ -75,29 +75,24 @@ Public Class ImportWizardTests
     End Sub
 
     ''' <summary>
-    ''' A sheet through the notes import wizard (table page, mapping grid, Finish): each row becomes a note of the
-    ''' contact its Contact column names (a contact not found is created). The wizard reads its sheet through Jet's OLE DB provider, which Mono has
-    ''' not, so the test gives the wizard the rows as that read returns them.
+    ''' A workbook (data/notes.xls) through the notes import wizard (its file loader, table page, mapping grid, Finish): each
+    ''' row becomes a note of the contact its Contact column names (a contact not found is created). The wizard lists the
+    ''' sheets through Excel and reads the chosen one through Jet's OLE DB provider.
     ''' </summary>
     <Fact>
     Public Sub SheetImportsIntoNotesOfContacts()
         Dim Data As String = Host.SampleCopy()
-        Dim Sheet As New DataSet
-        Dim Rows As DataTable = Sheet.Tables.Add("Table")
-        Rows.Columns.Add("Contact") : Rows.Columns.Add("Note Text") : Rows.Columns.Add("Display Date")
-        Rows.Rows.Add("Lee Carter", "Asked for a quote", "2024-03-05")
-        Rows.Rows.Add("Kim Lowe", "Sent samples", "2024-03-06")
         Using App As New Act.UI.ActApplication
             App.Logon(Data, "Alex Reed", "")
             Dim Wizard As New frmImportNotes(App)
             Wizard.Show()
-            GetType(frmImportNotes).GetField("gDs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Wizard, Sheet)
+            Wizard.LoadExcelFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "notes.xls"))
+            Assert.Equal("Notes", CType(Host.Find(Wizard, "cboSheetNames"), ComboBox).Text)
             Dim Tables As ComboBox = CType(Host.Find(Wizard, "cboACTTableName"), ComboBox)
             Tables.SelectedIndex = Tables.FindStringExact("Contact")
             Dim Steps As Wizard = CType(Host.Find(Wizard, "ImportWizard"), Wizard)
             Steps.SelectedPage = CType(Host.Find(Wizard, "wizTables"), WizardPage)
             Steps.NavigateNext()
-            Wizard.FillDataGridView()
 
             Dim Grid As DataGridView = CType(Host.Find(Wizard, "DataGridView1"), DataGridView)
             Dim Map = Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) R.Cells("Table Name").Value & "/" & R.Cells("Table Fields").Value).ToArray()

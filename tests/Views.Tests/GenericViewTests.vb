@@ -126,4 +126,68 @@ Public Class GenericViewTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The opportunity list made as the plug-in makes its contact, company and group lists: it lists the sample
+    ''' opportunities (their rows read through ACT!'s OLE DB provider), and Modify on a row opens that opportunity in the host.
+    ''' </summary>
+    <Fact>
+    Public Sub OpportunityViewListsTheSampleOpportunitiesAndModifyOpensOne()
+        Dim Opened As String() = ListAndModify(Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, "Opportunity", "OPPORTUNITY Stage", GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+                                               Function(App) App.ApplicationState.CurrentOpportunity.Name)
+        Assert.Equal({"Proposal", "Qualified"}, Opened.Take(2).OrderBy(Function(S) S).ToArray())
+        Assert.Equal(If(Opened(0) = "Qualified", "Kitchen fit-out", "Tool supply 2025"), Opened(2))
+    End Sub
+
+    ''' <summary>
+    ''' The Histories and Notes lists made as the plug-in's navigation groups make them (frmViewGeneric, table names
+    ''' tHistory/tNote): each lists the database's record, and Modify on its row opens the record's window.
+    ''' </summary>
+    <Theory>
+    <InlineData("History", "HISTORY REGARDING", "Quote discussed", "frmRecordHistory")>
+    <InlineData("Note", "NOTE NOTE", "Prefers mornings", "frmRecordNote")>
+    Public Sub HistoryAndNoteViewsListTheirRecordsAndModifyOpensOne(ByVal Name As String, ByVal Column As String, ByVal Text As String, ByVal Window As String)
+        Dim Opened As String() = ListAndModify(If(Name = "History", Gallanex.Common.Classes.ACTData.ACTTableName.tHistory, Gallanex.Common.Classes.ACTData.ACTTableName.tNote), Name, Column,
+                                               GallanexEnumorators.EntityViewMode.MultiDimensionalFramework, GallanexEnumorators.EntityTabMode.SingleTab, GallanexEnumorators.HostApplicationType.Impact, Nothing)
+        Assert.Equal({Text, Window}, Opened)
+    End Sub
+
+    ''' <summary>The view's rows (the column given), then what Modify on the first row opened (a window's type or the host's record).</summary>
+    Private Shared Function ListAndModify(ByVal Table As Gallanex.Common.Classes.ACTData.ACTTableName, ByVal Name As String, ByVal Column As String, ByVal ViewMode As GallanexEnumorators.EntityViewMode,
+                                          ByVal TabMode As GallanexEnumorators.EntityTabMode, ByVal Host As GallanexEnumorators.HostApplicationType, ByVal Current As Func(Of Act.UI.ActApplication, String)) As String()
+        Dim App As Act.UI.ActApplication = LogOn(Sub(Data As XElement)
+                                                     Data.Add(XElement.Parse("<History><ID>00000000-0000-0000-000a-000000000001</ID><HistoryTypeID>1</HistoryTypeID><Regarding>Quote discussed</Regarding><StartTime>2024-02-01T10:00:00</StartTime><EndTime>2024-02-01T10:20:00</EndTime><ContactIDs>00000000-0000-0000-0002-000000000004</ContactIDs></History>"),
+                                                              XElement.Parse("<Note><ID>00000000-0000-0000-000b-000000000001</ID><Text>Prefers mornings</Text><DisplayDate>2024-02-02T09:00:00</DisplayDate><ContactIDs>00000000-0000-0000-0002-000000000004</ContactIDs></Note>"))
+                                                 End Sub)
+        Dim Shown As New List(Of String)
+        ' Modify opens the record's window modally: it is noted and closed.
+        Dim Closer As New Timer With {.Interval = 200}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(W) W.Visible AndAlso W.GetType().Name.StartsWith("frmRecord")).ToList()
+                                        Shown.Add(F.GetType().Name)
+                                        F.Close()
+                                    Next
+                                End Sub
+        Try
+            Using form As New Form
+                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+                Dim View As New usrViewGeneric(App, App.ActFramework, ViewMode, TabMode, Host, Table, Name, Preferences, True, String.Empty, String.Empty, String.Empty)
+                form.Controls.Add(View)
+                form.Show()
+                View.RefreshList(True)
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
+                Shown.AddRange(DirectCast(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R(Column))))
+                Grid.Row = 0
+                Closer.Start()
+                View.SubItemEdit()
+                If Current IsNot Nothing Then Shown.Add(Current(App))
+            End Using
+        Finally
+            Closer.Dispose()
+            App.Close()
+        End Try
+        Return Shown.ToArray()
+    End Function
+
 End Class

@@ -38,4 +38,76 @@ Public Class OpportunityListTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The list's refresh of the changes only (its timer's and the plug-in's): an opportunity renamed since the last refresh,
+    ''' read back through ACT!'s OLE DB provider by its edit date, shows its new name in its row.
+    ''' </summary>
+    <Fact>
+    Public Sub RefreshOfChangesShowsAnOpportunityRenamedSince()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form
+                Dim List As New UsrViewOpportunityList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.FilterView, GallanexEnumorators.EntityTabMode.Cases)
+                form.Controls.Add(List)
+                form.Show()
+                List.RefreshOpportunityListPlus()
+                Threading.Thread.Sleep(1100)
+
+                Dim Renamed As Act.Framework.Opportunities.Opportunity = App.ActFramework.Opportunities.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().First(Function(O) O.Name = "Kitchen fit-out")
+                Renamed.Name = "Kitchen refit"
+                Renamed.Update()
+                List.RefreshOpportunityListPlusChanges()
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(List.Controls.Find("GridEX_Opps", True)(0), Janus.Windows.GridEX.GridEX)
+                Dim Shown As String() = DirectCast(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("OPPORTUNITY Name"))).OrderBy(Function(N) N).ToArray()
+                Assert.Equal(New String() {"Kitchen refit", "Tool supply 2025"}, Shown)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The product picker frmSetProducts as the opportunity's product lines list opens it (Add): it lists the database's
+    ''' products, which the list reads by SQL from ACT!'s PRODUCT view through the OLE DB provider.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductPickerListsTheDatabaseProducts()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Dim Listed As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 200}
+        AddHandler Closer.Tick, Sub()
+                                    For Each F As Form In Application.OpenForms.OfType(Of frmSetProducts)().Where(Function(W) W.Visible).ToList()
+                                        Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(F.Controls.Find("GridEXSingle", True)(0), Janus.Windows.GridEX.GridEX)
+                                        Listed.AddRange(DirectCast(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("Name"))))
+                                        F.Close()
+                                    Next
+                                End Sub
+        Try
+            Using form As New Form
+                Dim Folder As String = Path.Combine(Path.GetTempPath(), "products-" & Guid.NewGuid().ToString("N")) & "\"
+                Dim Preferences As New Gallanex.Common.Classes.Preferences_View(Folder, Folder, "Sample", "Product_Service", False, String.Empty)
+                Dim Lines As New usrOpportunityProducts(App, App.ActFramework, Preferences, GallanexEnumorators.HostApplicationType.BaseComponent)
+                form.Controls.Add(Lines)
+                form.Show()
+                App.ApplicationState.CurrentOpportunity = App.ActFramework.Opportunities.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().First()
+                Closer.Start()
+                ' the list's Add command
+                GetType(usrOpportunityProducts).GetMethod("OpenAddLineItems", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Lines, Nothing)
+            End Using
+        Finally
+            Closer.Dispose()
+            App.Close()
+        End Try
+        Assert.Equal({"Cordless drill", "Tool case"}, Listed.OrderBy(Function(N) N).ToArray())
+    End Sub
+
 End Class

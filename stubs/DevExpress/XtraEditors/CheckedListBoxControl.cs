@@ -3,8 +3,12 @@
 // drawn with the background colour they set.
 namespace DevExpress.XtraEditors
 {
-    public class CheckedListBoxControl : System.Windows.Forms.CheckedListBox
+    public class CheckedListBoxControl : System.Windows.Forms.CheckedListBox, System.ComponentModel.ISupportInitialize
     {
+        /// <summary>The designer brackets its settings with these (nothing to defer here).</summary>
+        public void BeginInit() { }
+        public void EndInit() { }
+
         /// <summary>How the hot item is painted (kept).</summary>
         public HighlightStyle HighlightedItemStyle { get; set; }
 

@@ -1,6 +1,6 @@
 // Stands in for DevExpress.XtraReports.UserDesigner.XRDesignRibbonForm (outside code that can't be had): the report
-// designer's ribbon window: its ribbon, the MDI controller that opens reports in design panels on it, and its dock
-// panels (field list, property grid, report explorer).
+// designer's ribbon window: its ribbon (with its Home page; the designer's own commands are not drawn), the MDI
+// controller that opens reports in design panels on it, and its dock panels (field list, property grid, report explorer).
 namespace DevExpress.XtraReports.UserDesigner
 {
     public class XRDesignRibbonForm : DevExpress.XtraBars.Ribbon.RibbonForm
@@ -9,6 +9,7 @@ namespace DevExpress.XtraReports.UserDesigner
         {
             Text = "Report Designer";
             RibbonControl = new DevExpress.XtraBars.Ribbon.RibbonControl { Dock = System.Windows.Forms.DockStyle.Top };
+            RibbonControl.Pages.Add(new DevExpress.XtraBars.Ribbon.RibbonPage { Name = "ribbonPageHome", Text = "Home" });
             Ribbon = RibbonControl;
             Controls.Add(RibbonControl);
             DesignMdiController = new XRDesignMdiController { Form = this };

@@ -58,6 +58,8 @@ namespace Janus.Windows.UI.CommandBars
                 {
                     if (commandManager != null) commandManager.RaiseCommandClick(command);
                     clicked.PerformClick();
+                    // The menu's command stands for the manager's command of its key: that one's Click is raised too.
+                    if (command != clicked) command.PerformClick();
                     if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
                 };
                 Items.Add(item);

@@ -1,5 +1,6 @@
 // Stands in for Microsoft.Office.Interop.Excel.Workbook (outside code that can't be had): a workbook file and its worksheets.
-// A text file (.csv, .txt) opens as one sheet named after the file, as Excel opens it; other formats are not read.
+// A text file (.csv, .txt) opens as one sheet named after the file, as Excel opens it; an Excel workbook (.xls, .xlsx)
+// opens with its worksheets' names, read through ExcelDataReader (their cells are not read); other formats are not read.
 using System.Collections.Generic;
 using System.IO;
 
@@ -24,8 +25,12 @@ namespace Microsoft.Office.Interop.Excel
             string ext = Path.GetExtension(fileName).ToLowerInvariant();
             if (ext == ".csv" || ext == ".txt")
                 sheets.Add(new Worksheet { Name = Path.GetFileNameWithoutExtension(fileName) });
+            else if (ext == ".xls" || ext == ".xlsx")
+                using (FileStream stream = File.Open(fileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                using (ExcelDataReader.IExcelDataReader reader = ExcelDataReader.ExcelReaderFactory.CreateReader(stream))
+                    do sheets.Add(new Worksheet { Name = reader.Name }); while (reader.NextResult());
             else
-                throw new System.NotSupportedException("Excel stand-in: reads .csv and .txt workbooks only: " + fileName);
+                throw new System.NotSupportedException("Excel stand-in: reads .csv, .txt, .xls and .xlsx workbooks only: " + fileName);
             Worksheets = new Sheets(sheets);
         }
 
