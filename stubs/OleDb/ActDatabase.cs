@@ -39,6 +39,7 @@ namespace OleDbProviders
         private static readonly Dictionary<string, string[]> Reporting = new Dictionary<string, string[]>
         {
             { "Opportunity", new[] { "TOTAL=AMOUNT", "ESTIMATED_CLOSE_DATE=ESTIMATEDCLOSEDATE", "ACTUAL_CLOSE_DATE=ACTUALCLOSEDATE" } },
+            { "Activity", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME" } },
             { "History", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME", "PRIVATE=ISPRIVATE" } },
             { "Note", new[] { "NOTE=TEXT", "NOTE_DATE=DISPLAYDATE", "PRIVATE=ISPRIVATE" } },
             { "Product", new[] { "PRODUCT=NAME", "CODE=ITEMNUMBER", "CREATE_DATE=CREATED", "EDIT_DATE=EDITED" } },
@@ -187,11 +188,19 @@ namespace OleDbProviders
                 }
             }
             if (tables.TryGetValue("Opportunity", out opportunities))
+            {
+                // ACT!'s view also names the opportunity's contact and that contact's company.
+                AddColumn(opportunities, "CONTACT"); AddColumn(opportunities, "COMPANY");
                 foreach (var o in opportunities.Rows)
                 {
-                    string contact; o.TryGetValue("CONTACTID", out contact);
+                    string contact, id, v; o.TryGetValue("CONTACTID", out contact);
                     if (contact != null) AddLink(links, "Opportunity", o[opportunities.Key], "Contact", contact);
+                    var c = contact == null || contacts == null ? null : contacts.Rows.FirstOrDefault(r => r.TryGetValue(contacts.Key, out id) && string.Equals(id, contact, StringComparison.OrdinalIgnoreCase));
+                    if (c == null) continue;
+                    c.TryGetValue("FULLNAME", out v); o["CONTACT"] = v;
+                    c.TryGetValue("COMPANYNAME", out v); o["COMPANY"] = v;
                 }
+            }
             // Who manages, created and last edited a record (user names), and when it was created and edited.
             var users = root.Elements("User").Where(u => u.Element("ID") != null && u.Element("Name") != null)
                 .ToDictionary(u => u.Element("ID").Value.Trim().ToLowerInvariant(), u => u.Element("Name").Value);
@@ -227,6 +236,7 @@ namespace OleDbProviders
                 }
                 if (view.Key == "History") { AddColumn(t, "HISTORY_TYPE"); AddColumn(t, "DURATION"); t.ActTypes["DURATION"] = "NUMBER"; }
                 if (view.Key == "Opportunity") { AddColumn(t, "WEIGHTED_TOTAL"); t.ActTypes["WEIGHTED_TOTAL"] = "CURRENCY"; }
+                if (view.Key == "Activity") { AddColumn(t, "CLEARED"); AddColumn(t, "CLEARED_DATES"); t.ActTypes["CLEARED_DATES"] = "CHARACTER"; }
                 foreach (var r in t.Rows)
                 {
                     string a, b, name;
@@ -235,6 +245,13 @@ namespace OleDbProviders
                     if (view.Key == "Opportunity" && r.TryGetValue("AMOUNT", out a) && r.TryGetValue("PROBABILITY", out b)
                         && decimal.TryParse(a, NumberStyles.Number, CultureInfo.InvariantCulture, out total) && decimal.TryParse(b, NumberStyles.Number, CultureInfo.InvariantCulture, out probability))
                         r["WEIGHTED_TOTAL"] = Math.Round(total * probability / 100m, 2).ToString(CultureInfo.InvariantCulture);
+                    // an activity's cleared flag as ACT!'s Yes/No and, once cleared, its day as the one cleared (the stand-in keeps no clearing dates)
+                    if (view.Key == "Activity")
+                    {
+                        r.TryGetValue("ISCLEARED", out a); r.TryGetValue("STARTTIME", out b);
+                        r["CLEARED"] = a == "true" ? "Yes" : "No";
+                        r["CLEARED_DATES"] = a == "true" && b != null && b.Length >= 10 ? b.Substring(0, 10) : null;
+                    }
                     if (view.Key != "History") continue;
                     if (r.TryGetValue("HISTORYTYPEID", out a) && a != null && historyTypes.TryGetValue(a.Trim(), out name)) r["HISTORY_TYPE"] = name;
                     if (r.TryGetValue("STARTTIME", out a) && r.TryGetValue("ENDTIME", out b) && DateTime.TryParse(a, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind, out start)

@@ -18,19 +18,7 @@ Public Class EmailTemplateEditorTests
         Dim Blank As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Gallanex Impact V4", "Gallanex.Templates", "BlankTemplates", "_Blank.TPL")
         Directory.CreateDirectory(Path.GetDirectoryName(Blank))
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Plugins", "Gallanex Computing", "BlankTemplates", "_BLANK.TPL"), Blank, True)
-        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim Hand As TemplateHand = CType(Domain.CreateInstanceAndUnwrap(GetType(TemplateHand).Assembly.FullName, GetType(TemplateHand).FullName), TemplateHand)
-            Hand.Arm(Job, Path.Combine(Path.GetDirectoryName(Data), "Welcome.TPL"))
-            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Data, "Alex Reed"}))
-            Program.SetApartmentState(Threading.ApartmentState.STA)
-            Program.Start()
-            Assert.True(Program.Join(90000), "the host did not close")
-            Assert.Null(Hand.Failure)
-            Return Hand.Editors.Concat({"made:" & Hand.TemplateMade}).ToArray()
-        Finally
-            AppDomain.Unload(Domain)
-        End Try
+        Return DomainHand.Run(Of TemplateHand, String())(Data, Sub(Hand) Hand.Arm(Job, Path.Combine(Path.GetDirectoryName(Data), "Welcome.TPL")), Function(Hand) Hand.Editors.Concat({"made:" & Hand.TemplateMade}).ToArray())
     End Function
 
     ''' <summary>New, a file name given: the template is made and the editor opens over it, empty.</summary>
@@ -56,54 +44,34 @@ End Class
 ''' and text), types and saves where the job says, and answers the message boxes with OK.
 ''' </summary>
 Public Class TemplateHand
-    Inherits MarshalByRefObject
+    Inherits DomainHand
 
-    Public Failure As String
     Public Editors As New List(Of String)
     Public TemplateMade As Boolean
     Private Job, Template As String
-    Private Started, Named As Boolean
+    Private Named As Boolean
 
-    Public Sub Arm(ByVal Job As String, ByVal Template As String)
+    Public Overloads Sub Arm(ByVal Job As String, ByVal Template As String)
         Me.Job = Job
         Me.Template = Template
-        Dim Worker As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
-        Worker.Start()
+        ' after the logon, Mono's lack of a printer, which the editor's page setup reports (see the README)
+        Answer = DialogResult.OK
+        Arm()
     End Sub
 
-    Private Sub Watch()
-        Dim Until As Date = Now.AddSeconds(80)
-        While Now < Until
-            Threading.Thread.Sleep(200)
-            Try
-                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If Not F.Visible Then Continue For
-                    Dim Name As String = F.GetType().FullName
-                    If Name.Contains("frmNagRegistration") Then
-                        F.BeginInvoke(New Action(Sub() Host.CloseNag(F)))
-                    ElseIf Name.Contains("frmError") Then
-                        Editors.Add("error: " & Host.Find(F, "lblMessage1").Text)
-                        F.BeginInvoke(New Action(AddressOf F.Close))
-                    ElseIf Name.Contains("frmAiError") Then
-                        F.BeginInvoke(New Action(AddressOf F.Close))
-                    ElseIf Name.Contains("MessageBox") Then
-                        ' before the logon the trial's questions (No); after it, Mono's lack of a printer, which the editor's page setup reports (see the README).
-                        F.BeginInvoke(New Action(Sub() F.DialogResult = If(Started, DialogResult.OK, DialogResult.No)))
-                    ElseIf Name.Contains("DialogForm") AndAlso Not Named Then
-                        Named = True
-                        F.BeginInvoke(New Action(Sub() SaveAs(F)))
-                    ElseIf TypeOf F Is Gallanex.Common.DocEngine.frmMain AndAlso F.Tag Is Nothing Then
-                        F.Tag = "seen"
-                        F.BeginInvoke(New Action(Sub() Edit(F)))
-                    ElseIf TypeOf F Is Act.UI.ActApplication AndAlso Not Started AndAlso F.IsHandleCreated AndAlso CType(F, Act.UI.ActApplication).CurrentView IsNot Nothing Then
-                        Started = True
-                        F.BeginInvoke(New Action(Sub() Use(CType(F, Act.UI.ActApplication))))
-                    End If
-                Next
-            Catch ex As InvalidOperationException
-                ' the forms changed while they were read: the next round reads them again
-            End Try
-        End While
+    Protected Overrides Sub OnWindow(ByVal F As Form, ByVal Name As String)
+        If Name.Contains("frmError") Then
+            Editors.Add("error: " & Host.Find(F, "lblMessage1").Text)
+            F.BeginInvoke(New Action(AddressOf F.Close))
+        ElseIf Name.Contains("DialogForm") AndAlso Not Named Then
+            Named = True
+            F.BeginInvoke(New Action(Sub() SaveAs(F)))
+        ElseIf TypeOf F Is Gallanex.Common.DocEngine.frmMain AndAlso F.Tag Is Nothing Then
+            F.Tag = "seen"
+            F.BeginInvoke(New Action(Sub() Edit(F)))
+        Else
+            MyBase.OnWindow(F, Name)
+        End If
     End Sub
 
     ''' <summary>The save dialog (Mono's): the template's name typed, Save pressed.</summary>
@@ -125,32 +93,20 @@ Public Class TemplateHand
         F.Close()
     End Sub
 
-    Private Sub Use(ByVal App As Act.UI.ActApplication)
-        Try
-            ' The plug-in's templates list (no EmailTemplates.xml ships: read as empty).
-            If Gallanex.UI.Impact.ImpactforACT.oDSEmailTemplates.Tables("EmailTemplates") Is Nothing Then
-                Dim Templates As New System.Data.DataTable("EmailTemplates")
-                For Each Column As String In {"Guid", "EmailTemplateTitle", "EmailTemplateLocation", "EmailTemplateType"}
-                    Templates.Columns.Add(Column)
-                Next
-                Gallanex.UI.Impact.ImpactforACT.oDSEmailTemplates.Tables.Add(Templates)
-            End If
-            Dim Window As New Gallanex.UI.Impact.frmEmailTemplates(App, App.ActFramework)
-            AddHandler Window.Shown, Sub()
-                                         Try
-                                             CType(Host.Find(Window, "btnNew"), Button).PerformClick()
-                                         Catch ex As ArgumentOutOfRangeException
-                                             ' New ends by keeping the template's folder, cut at its last "": a path here has none (see the README).
-                                         End Try
-                                         TemplateMade = File.Exists(Template)
-                                         If Job = "save" Then Gallanex.Common.DocEngine.MergeDocuments.TemplateOpenWithVerb(Template, App.ApplicationState.CurrentContact, "Contacts")
-                                         Window.Close()
-                                     End Sub
-            Window.ShowDialog()
-        Catch ex As Exception
-            Failure = ex.ToString()
-        End Try
-        App.BeginInvoke(New Action(AddressOf App.Close))
+    Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
+        NoEmailTemplates()
+        Dim Window As New Gallanex.UI.Impact.frmEmailTemplates(App, App.ActFramework)
+        AddHandler Window.Shown, Sub()
+                                     Try
+                                         CType(Host.Find(Window, "btnNew"), Button).PerformClick()
+                                     Catch ex As ArgumentOutOfRangeException
+                                         ' New ends by keeping the template's folder, cut at its last "": a path here has none (see the README).
+                                     End Try
+                                     TemplateMade = File.Exists(Template)
+                                     If Job = "save" Then Gallanex.Common.DocEngine.MergeDocuments.TemplateOpenWithVerb(Template, App.ApplicationState.CurrentContact, "Contacts")
+                                     Window.Close()
+                                 End Sub
+        Window.ShowDialog()
     End Sub
 
 End Class

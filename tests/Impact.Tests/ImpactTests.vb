@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -22,19 +23,10 @@ Public Class ImpactTests
     ''' </summary>
     <Fact>
     Public Sub PluginMenuOpensSettingsWindow()
-        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim Hand As HostHand = CType(Domain.CreateInstanceAndUnwrap(GetType(HostHand).Assembly.FullName, GetType(HostHand).FullName), HostHand)
-            Hand.Arm("act-ui://com.act/application/menu/tools/IMPMenu", "frmAboutImpact")
-            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Host.SampleCopy(), "Alex Reed"}))
-            Program.SetApartmentState(Threading.ApartmentState.STA)
-            Program.Start()
-            Assert.True(Program.Join(90000), "the host did not close")
-            Assert.True(Hand.Clicked, "no Tools menu item " & Hand.Urn)
-            Assert.True(Hand.Seen, "the menu item opened no settings window")
-        Finally
-            AppDomain.Unload(Domain)
-        End Try
+        Dim Urn As String = "act-ui://com.act/application/menu/tools/IMPMenu"
+        Dim Noted As Boolean() = DomainHand.Run(Of HostHand, Boolean())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Urn, "frmAboutImpact"), Function(Hand) {Hand.Clicked, Hand.Seen})
+        Assert.True(Noted(0), "no Tools menu item " & Urn)
+        Assert.True(Noted(1), "the menu item opened no settings window")
     End Sub
 
     ''' <summary>
@@ -50,28 +42,22 @@ Public Class ImpactTests
         ' A new install's trial record, not yet registered.
         File.Delete(Records(0))
         Dim Service As New RegistrationService.WebRegistrationService()
-        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
         Try
             Try
                 Service.Start()
             Catch ex As Exception
                 ' the port is taken by another start's stand-in, which answers as this one does
             End Try
-            Dim Hand As HostHand = CType(Domain.CreateInstanceAndUnwrap(GetType(HostHand).Assembly.FullName, GetType(HostHand).FullName), HostHand)
-            Hand.Register = True
-            Hand.Label = "lblemail"
-            Hand.Arm("act-ui://com.act/application/menu/tools/IMPMenu", "frmAboutImpact")
-            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Host.SampleCopy(), "Alex Reed"}))
-            Program.SetApartmentState(Threading.ApartmentState.STA)
-            Program.Start()
-            Assert.True(Program.Join(90000), "the host did not close")
-            Assert.Equal("alex@example.com", Hand.LabelText)
+            Assert.Equal("alex@example.com", DomainHand.Run(Of HostHand, String)(Host.SampleCopy(), Sub(Hand)
+                                                                                                    Hand.Register = True
+                                                                                                    Hand.Label = "lblemail"
+                                                                                                    Hand.Arm("act-ui://com.act/application/menu/tools/IMPMenu", "frmAboutImpact")
+                                                                                                End Sub, Function(Hand) Hand.LabelText))
             ' A registered trial, not a licence: the record keeps no serial number.
             Dim Record As New DataSet()
             Record.ReadXml(Records(0))
             Assert.Equal("", Record.Tables(0).Rows(0)("SerialNumber"))
         Finally
-            AppDomain.Unload(Domain)
             Try
                 Service.Dispose()
             Catch ex As Exception
@@ -196,12 +182,151 @@ Public Class ImpactTests
 End Class
 
 ''' <summary>
-''' A user's hand in the host's application domain (the host's program runs there): it closes the nag window,
-''' answers No to message boxes, clicks a menu item once the host is logged on, and closes the window that
-''' item opens, then the host.
+''' A user's hand in the host's application domain (the host's program runs there): on a thread of its own it watches
+''' the windows that open; it closes the trial's nag window (leaving the trial unregistered) and the AI plug-in's error
+''' report, answers message boxes (No before the logon, Answer after it) and, once the host is logged on, runs Use on
+''' the host's thread, noting its failure, then closes the host.
+''' </summary>
+Public MustInherit Class DomainHand
+    Inherits MarshalByRefObject
+
+    Public Failure As String
+    Protected App As Act.UI.ActApplication
+    Protected Started As Boolean
+    Protected Answer As DialogResult = DialogResult.No
+    ''' <summary>The Impact plug-in the host joined, once FindPlugin found it.</summary>
+    Protected Plugin As Gallanex.UI.Impact.ImpactforACT
+    ''' <summary>What sets back the preferences Switch switched on, after Use.</summary>
+    Protected Restore As New List(Of Action)
+
+    ''' <summary>
+    ''' ActHost.exe's start on the data in an application domain of its own (see PluginMenuOpensSettingsWindow), with a
+    ''' hand of the type armed by Arm: the host must close and the hand note no failure; Read reads what it noted.
+    ''' </summary>
+    Friend Shared Function Run(Of THand As DomainHand, TResult)(ByVal Data As String, ByVal Arm As Action(Of THand), ByVal Read As Func(Of THand, TResult)) As TResult
+        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Dim Hand As THand = CType(Domain.CreateInstanceAndUnwrap(GetType(THand).Assembly.FullName, GetType(THand).FullName), THand)
+            Arm(Hand)
+            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Data, "Alex Reed"}))
+            Program.SetApartmentState(Threading.ApartmentState.STA)
+            Program.Start()
+            Assert.True(Program.Join(90000), "the host did not close")
+            Assert.Null(Hand.Failure)
+            Return Read(Hand)
+        Finally
+            AppDomain.Unload(Domain)
+        End Try
+    End Function
+
+    Public Sub Arm()
+        Dim Worker As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+        Worker.Start()
+    End Sub
+
+    Private Sub Watch()
+        Dim Until As Date = Now.AddSeconds(80)
+        While Now < Until
+            Threading.Thread.Sleep(200)
+            Try
+                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If F.Visible AndAlso TypeOf F Is Act.UI.ActApplication Then
+                        App = CType(F, Act.UI.ActApplication)
+                    ElseIf F.Visible Then
+                        OnWindow(F, F.GetType().FullName)
+                    End If
+                Next
+                If Round() Then Return
+            Catch ex As InvalidOperationException
+                ' the forms changed while they were read: the next round reads them again
+            End Try
+        End While
+        TimeUp()
+    End Sub
+
+    ''' <summary>A window open beside the host's, by its type's full name.</summary>
+    Protected Overridable Sub OnWindow(ByVal F As Form, ByVal Name As String)
+        If Name.Contains("frmNagRegistration") Then
+            F.BeginInvoke(New Action(Sub() Host.CloseNag(F)))
+        ElseIf Name.Contains("MessageBox") Then
+            F.BeginInvoke(New Action(Sub() F.DialogResult = If(Started, Answer, DialogResult.No)))
+        ElseIf Name.Contains("frmAiError") Then
+            ' the AI plug-in's report of the view shown again (it reads the former view's splitter)
+            F.BeginInvoke(New Action(AddressOf F.Close))
+        End If
+    End Sub
+
+    ''' <summary>After each look at the windows: the logon ends with the host's first view. True: the watch ends.</summary>
+    Protected Overridable Function Round() As Boolean
+        If Not Started AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.CurrentView IsNot Nothing Then
+            Started = True
+            App.BeginInvoke(New Action(Sub()
+                                           Try
+                                               Use(App)
+                                           Catch ex As Exception
+                                               Failure = ex.ToString()
+                                           Finally
+                                               For Each R As Action In Restore
+                                                   R()
+                                               Next
+                                           End Try
+                                           App.BeginInvoke(New Action(AddressOf App.Close))
+                                       End Sub))
+        End If
+        Return False
+    End Function
+
+    Protected Overridable Sub Use(ByVal App As Act.UI.ActApplication)
+    End Sub
+
+    Protected Overridable Sub TimeUp()
+    End Sub
+
+    ''' <summary>Behind the licence check: the plug-in found (its handler of the logon) and its mode set as a licensed start sets it.</summary>
+    Protected Sub FindPlugin(ByVal App As Act.UI.ActApplication, Optional ByVal Mode As String = Nothing)
+        Dim Logon As [Delegate] = CType(GetType(Act.UI.ActApplication).GetField("AfterLogon", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(App), [Delegate])
+        Plugin = CType(Logon.GetInvocationList().Select(Function(D) D.Target).First(Function(O) TypeOf O Is Gallanex.UI.Impact.ImpactforACT), Gallanex.UI.Impact.ImpactforACT)
+        Dim ProductMode As FieldInfo = CType(Member("ProductMode"), FieldInfo)
+        If Mode IsNot Nothing Then ProductMode.SetValue(Plugin, [Enum].Parse(ProductMode.FieldType, Mode))
+    End Sub
+
+    ''' <summary>A preference (Key of P, one of the plug-in's preferences objects) switched on; it is set back after Use.</summary>
+    Protected Sub Switch(ByVal P As Object, ByVal Key As String)
+        Dim Was As String = CStr(P.GetValue(Key))
+        P.SetValue(Key, "TRUE")
+        Restore.Add(Sub() P.SetValue(Key, Was))
+    End Sub
+
+    ''' <summary>The plug-in's e-mail templates list, read as empty (no EmailTemplates.xml ships).</summary>
+    Protected Shared Sub NoEmailTemplates()
+        If Gallanex.UI.Impact.ImpactforACT.oDSEmailTemplates.Tables("EmailTemplates") IsNot Nothing Then Return
+        Dim Templates As New System.Data.DataTable("EmailTemplates")
+        For Each Column As String In {"Guid", "EmailTemplateTitle", "EmailTemplateLocation", "EmailTemplateType"}
+            Templates.Columns.Add(Column)
+        Next
+        Gallanex.UI.Impact.ImpactforACT.oDSEmailTemplates.Tables.Add(Templates)
+    End Sub
+
+    Protected Shared Function Member(ByVal Name As String) As MemberInfo
+        Return GetType(Gallanex.UI.Impact.ImpactforACT).GetMember(Name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic).First()
+    End Function
+
+    Protected Function Value(ByVal Name As String) As Object
+        Return CType(Member(Name), FieldInfo).GetValue(Plugin)
+    End Function
+
+    Protected Sub Invoke(ByVal Name As String, ByVal ParamArray Args() As Object)
+        CType(Member(Name), MethodInfo).Invoke(Plugin, Args)
+    End Sub
+
+End Class
+
+''' <summary>
+''' A user's hand in the host's application domain: it clicks a menu item once the host is logged on, and closes the
+''' window that item opens, then the host.
 ''' </summary>
 Public Class HostHand
-    Inherits MarshalByRefObject
+    Inherits DomainHand
 
     Public Urn As String
     Public Clicked As Boolean
@@ -211,55 +336,48 @@ Public Class HostHand
     ''' <summary>Set: the text of this control of the window is noted in LabelText.</summary>
     Public Label As String
     Public LabelText As String
-    Private Closing As Boolean
+    Private Window As String
+    Private WindowOpen, Closing As Boolean
 
-    Public Sub Arm(ByVal Urn As String, ByVal Window As String)
+    Public Overloads Sub Arm(ByVal Urn As String, ByVal Window As String)
         Me.Urn = Urn
-        Dim Worker As New Threading.Thread(Sub() Watch(Window)) With {.IsBackground = True}
-        Worker.Start()
+        Me.Window = Window
+        Arm()
     End Sub
 
-    Private Sub Watch(ByVal Window As String)
-        Dim Until As Date = Now.AddSeconds(80)
-        Dim App As Act.UI.ActApplication = Nothing
-        While Now < Until
-            Threading.Thread.Sleep(200)
-            Try
-                Dim WindowOpen As Boolean = False
-                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If Not F.Visible Then Continue For
-                    Dim Name As String = F.GetType().FullName
-                    If Name.Contains("frmNagRegistration") Then
-                        F.BeginInvoke(New Action(Sub() If Register Then F.Close() Else Host.CloseNag(F)))
-                    ElseIf Name.Contains("MessageBox") Then
-                        F.BeginInvoke(New Action(Sub() F.DialogResult = DialogResult.No))
-                    ElseIf Name.Contains(Window) Then
-                        Seen = True
-                        WindowOpen = True
-                        If Label IsNot Nothing AndAlso LabelText Is Nothing Then LabelText = CStr(F.Invoke(New Func(Of String)(Function() Host.Find(F, Label).Text)))
-                        F.BeginInvoke(New Action(AddressOf F.Close))
-                    ElseIf TypeOf F Is Act.UI.ActApplication Then
-                        App = CType(F, Act.UI.ActApplication)
-                    End If
-                Next
-                ' Once the window was seen and has closed (its modal loop ended), the host is closed; dialogs it
-                ' shows on closing are answered too.
-                If Seen AndAlso Not WindowOpen AndAlso App IsNot Nothing AndAlso Not Closing Then
-                    Closing = True
-                    App.BeginInvoke(New Action(AddressOf App.Close))
-                End If
-                If Closing AndAlso (App.IsDisposed OrElse Not Application.OpenForms.Cast(Of Form).Contains(App)) Then Return
-                If Not Clicked AndAlso App IsNot Nothing AndAlso App.IsHandleCreated Then
-                    Dim Item As ToolStripMenuItem = CType(App.Invoke(New Func(Of ToolStripMenuItem)(Function() Host.MenuItem(App, Urn))), ToolStripMenuItem)
-                    If Item IsNot Nothing Then
-                        Clicked = True
-                        App.BeginInvoke(New Action(AddressOf Item.PerformClick))
-                    End If
-                End If
-            Catch ex As InvalidOperationException
-                ' the forms changed while they were read: the next round reads them again
-            End Try
-        End While
+    Protected Overrides Sub OnWindow(ByVal F As Form, ByVal Name As String)
+        If Register AndAlso Name.Contains("frmNagRegistration") Then
+            F.BeginInvoke(New Action(AddressOf F.Close))
+        ElseIf Name.Contains(Window) Then
+            Seen = True
+            WindowOpen = True
+            If Label IsNot Nothing AndAlso LabelText Is Nothing Then LabelText = CStr(F.Invoke(New Func(Of String)(Function() Host.Find(F, Label).Text)))
+            F.BeginInvoke(New Action(AddressOf F.Close))
+        Else
+            MyBase.OnWindow(F, Name)
+        End If
+    End Sub
+
+    Protected Overrides Function Round() As Boolean
+        ' Once the window was seen and has closed (its modal loop ended), the host is closed; dialogs it
+        ' shows on closing are answered too.
+        If Seen AndAlso Not WindowOpen AndAlso App IsNot Nothing AndAlso Not Closing Then
+            Closing = True
+            App.BeginInvoke(New Action(AddressOf App.Close))
+        End If
+        WindowOpen = False
+        If Closing AndAlso (App.IsDisposed OrElse Not Application.OpenForms.Cast(Of Form).Contains(App)) Then Return True
+        If Not Clicked AndAlso App IsNot Nothing AndAlso App.IsHandleCreated Then
+            Dim Item As ToolStripMenuItem = CType(App.Invoke(New Func(Of ToolStripMenuItem)(Function() Host.MenuItem(App, Urn))), ToolStripMenuItem)
+            If Item IsNot Nothing Then
+                Clicked = True
+                App.BeginInvoke(New Action(AddressOf Item.PerformClick))
+            End If
+        End If
+        Return False
+    End Function
+
+    Protected Overrides Sub TimeUp()
         If App IsNot Nothing Then App.BeginInvoke(New Action(AddressOf App.Close))
     End Sub
 

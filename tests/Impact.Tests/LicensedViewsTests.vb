@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -12,19 +10,7 @@ Public Class LicensedViewsTests
 
     ''' <summary>The views, windows and activities the hand noted.</summary>
     Private Shared Function Run(ByVal Mode As String, ByVal Job As String) As String()()
-        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim Hand As LicensedHand = CType(Domain.CreateInstanceAndUnwrap(GetType(LicensedHand).Assembly.FullName, GetType(LicensedHand).FullName), LicensedHand)
-            Hand.Arm(Mode, Job)
-            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Host.SampleCopy(), "Alex Reed"}))
-            Program.SetApartmentState(Threading.ApartmentState.STA)
-            Program.Start()
-            Assert.True(Program.Join(90000), "the host did not close")
-            Assert.Null(Hand.Failure)
-            Return {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray(), Hand.Listed.ToArray()}
-        Finally
-            AppDomain.Unload(Domain)
-        End Try
+        Return DomainHand.Run(Of LicensedHand, String()())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Mode, Job), Function(Hand) {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray(), Hand.Listed.ToArray()})
     End Function
 
     ''' <summary>
@@ -97,55 +83,21 @@ End Class
 ''' (its menus, its view handlers, its preferences read again); the preferences it switches on are set back after.
 ''' </summary>
 Public Class LicensedHand
-    Inherits MarshalByRefObject
+    Inherits DomainHand
 
-    Public Failure As String
     Public Shown As New List(Of String)
     Public Windows As New List(Of String)
     Public Scheduled As New List(Of String)
     Public Listed As New List(Of String)
     Private Mode, Job As String
-    Private Started As Boolean
-    Private Answer As DialogResult = DialogResult.No
 
-    Public Sub Arm(ByVal Mode As String, ByVal Job As String)
+    Public Overloads Sub Arm(ByVal Mode As String, ByVal Job As String)
         Me.Mode = Mode
         Me.Job = Job
-        Dim Worker As New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
-        Worker.Start()
+        Arm()
     End Sub
 
-    Private Sub Watch()
-        Dim Until As Date = Now.AddSeconds(80)
-        While Now < Until
-            Threading.Thread.Sleep(200)
-            Try
-                Dim App As Act.UI.ActApplication = Nothing
-                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If Not F.Visible Then Continue For
-                    Dim Name As String = F.GetType().FullName
-                    If TypeOf F Is Act.UI.ActApplication Then
-                        App = CType(F, Act.UI.ActApplication)
-                    ElseIf Name.Contains("MessageBox") Then
-                        F.BeginInvoke(New Action(Sub() F.DialogResult = Answer))
-                    ElseIf Not Started AndAlso Name.Contains("frmNagRegistration") Then
-                        F.BeginInvoke(New Action(Sub() Host.CloseNag(F)))
-                    ElseIf Not Started OrElse Name.Contains("frmAiError") Then
-                        ' the trial's nag window; the AI plug-in's report of the view shown again
-                        F.BeginInvoke(New Action(AddressOf F.Close))
-                    End If
-                Next
-                If Not Started AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.CurrentView IsNot Nothing Then
-                    Started = True
-                    App.BeginInvoke(New Action(Sub() Use(App)))
-                End If
-            Catch ex As InvalidOperationException
-                ' the forms changed while they were read: the next round reads them again
-            End Try
-        End While
-    End Sub
-
-    Private Sub Use(ByVal App As Act.UI.ActApplication)
+    Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         ' The windows the plug-in opens modally are noted and closed.
         Dim Closer As New Timer With {.Interval = 200}
         AddHandler Closer.Tick, Sub()
@@ -156,28 +108,15 @@ Public Class LicensedHand
                                         End If
                                     Next
                                 End Sub
-        Dim Restore As New List(Of Action)
         Try
             ' The plug-in finds the navigation bar on its timer's first tick after the logon.
             Host.Pump(1500)
-            Dim Logon As [Delegate] = CType(GetType(Act.UI.ActApplication).GetField("AfterLogon", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(App), [Delegate])
-            Dim Plugin As Object = Logon.GetInvocationList().Select(Function(D) D.Target).First(Function(O) TypeOf O Is Gallanex.UI.Impact.ImpactforACT)
-            Dim T As Type = Plugin.GetType()
-            Dim Member = Function(Name As String) T.GetMember(Name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic).First()
-            Dim Value = Function(Name As String) CType(Member(Name), FieldInfo).GetValue(Plugin)
-            Dim Invoke = Sub(Name As String, Args() As Object) CType(Member(Name), MethodInfo).Invoke(Plugin, Args)
-            Dim Mode As FieldInfo = CType(Member("ProductMode"), FieldInfo)
-            Mode.SetValue(Plugin, [Enum].Parse(Mode.FieldType, Me.Mode))
+            FindPlugin(App, Mode)
             Closer.Start()
             If Job = "views" Then
-                Invoke("AddMenus", Nothing)
-                Invoke("AddhandlersToolkit", Nothing)
+                Invoke("AddMenus")
+                Invoke("AddhandlersToolkit")
                 Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
-                Dim Switch = Sub(P As Object, Key As String)
-                                 Dim Was As String = CStr(P.GetValue(Key))
-                                 P.SetValue(Key, "TRUE")
-                                 Restore.Add(Sub() P.SetValue(Key, Was))
-                             End Sub
                 For Each V As String In {"IContactListView", "ICompanyListView", "IGroupListView", "ICalendarView", "ITaskView", "IReportListView", "IOpportunityView"}
                     Switch(Preferences, Preferences.CurrentDatabaseName & ".MasterSwitch.Act.UI." & V)
                 Next
@@ -214,13 +153,9 @@ Public Class LicensedHand
                 Next
             ElseIf Job = "custom" Then
                 Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
-                Invoke("PreferencesSaved", Nothing)
-                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
-                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS"
-                Dim Was As String = CStr(Preferences.GetValue(Key))
-                Preferences.SetValue(Key, "TRUE")
-                Restore.Add(Sub() Preferences.SetValue(Key, Was))
-                Invoke("CustomViewsUpdateUI", Nothing)
+                Invoke("PreferencesSaved")
+                Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS")
+                Invoke("CustomViewsUpdateUI")
                 Dim Table As ToolStripMenuItem = Host.MenuItem(App, "act-ui://com.act/application/menu/contact/PROJECTS")
                 Shown.AddRange(Table.DropDownItems.Cast(Of ToolStripItem).Select(Function(I) I.Text))
                 For Each Item As ToolStripMenuItem In {Host.MenuItem(App, "act-ui://com.act/application/menu/view/PROJECTS"), CType(Table.DropDownItems(0), ToolStripMenuItem)}
@@ -239,14 +174,10 @@ Public Class LicensedHand
                     Project.Update()
                     Projects(Project.ID.ToString()) = Item.Item2
                 Next
-                Invoke("PreferencesSaved", Nothing)
-                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
-                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS"
-                Dim Was As String = CStr(Preferences.GetValue(Key))
-                Preferences.SetValue(Key, "TRUE")
-                Restore.Add(Sub() Preferences.SetValue(Key, Was))
+                Invoke("PreferencesSaved")
+                Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS")
                 App.UIContactManager.ShowDetailView()
-                Invoke("CustomViewsUpdateUI", Nothing)
+                Invoke("CustomViewsUpdateUI")
                 Dim Tabs As TabControl = CType(Host.Find(App, "Tabs"), TabControl)
                 Dim Page As TabPage = Tabs.TabPages("PROJECTS_GallanexCustomTab")
                 If Page IsNot Nothing Then
@@ -259,13 +190,9 @@ Public Class LicensedHand
             ElseIf Job = "customnew" Then
                 ' A table named as its folder's case-insensitive lookups name it ("Projects"): see the README.
                 Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "Projects", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
-                Invoke("PreferencesSaved", Nothing)
-                Dim Preferences As Gallanex.Common.Classes.Preferences_Impact = CType(Value("Preferences"), Gallanex.Common.Classes.Preferences_Impact)
-                Dim Key As String = Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_Projects"
-                Dim Was As String = CStr(Preferences.GetValue(Key))
-                Preferences.SetValue(Key, "TRUE")
-                Restore.Add(Sub() Preferences.SetValue(Key, Was))
-                Invoke("CustomViewsUpdateUI", Nothing)
+                Invoke("PreferencesSaved")
+                Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_Projects")
+                Invoke("CustomViewsUpdateUI")
                 Dim Records = Function() Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(App.ActFramework, "Projects").GetCustomEntities(Nothing, Nothing).Count
                 Dim Before As Integer = Records()
                 Closer.Stop()
@@ -280,7 +207,7 @@ Public Class LicensedHand
                 Closer.Start()
                 Scheduled.Add(CStr(Records() - Before))
             Else
-                Invoke("PreferencesSaved", Nothing)
+                Invoke("PreferencesSaved")
                 Dim Bar As Object = Value("_UltraExplorerBar")
                 For Each Group As Object In CType(Bar.Groups, IEnumerable).Cast(Of Object)().Where(Function(G) TypeOf G.Tag Is Gallanex.Common.Classes.Objects.ObjectNamed).ToList()
                     ' The plug-in's GroupClick handler, as the bar raises it for the group's button (the stand-in host's own
@@ -292,15 +219,9 @@ Public Class LicensedHand
                     If View IsNot Nothing Then View.Hide()
                 Next
             End If
-        Catch ex As Exception
-            Failure = ex.ToString()
         Finally
             Closer.Stop()
-            For Each R As Action In Restore
-                R()
-            Next
         End Try
-        App.BeginInvoke(New Action(AddressOf App.Close))
     End Sub
 
 End Class

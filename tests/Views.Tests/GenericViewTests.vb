@@ -128,14 +128,15 @@ Public Class GenericViewTests
 
     ''' <summary>
     ''' The opportunity list made as the plug-in makes its contact, company and group lists: it lists the sample
-    ''' opportunities (their rows read through ACT!'s OLE DB provider), and Modify on a row opens that opportunity in the host.
+    ''' opportunities by name in its default layout's name column (their rows read through ACT!'s OLE DB provider),
+    ''' and Modify on a row opens that opportunity in the host.
     ''' </summary>
     <Fact>
     Public Sub OpportunityViewListsTheSampleOpportunitiesAndModifyOpensOne()
-        Dim Opened As String() = ListAndModify(Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, "Opportunity", "OPPORTUNITY Stage", GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+        Dim Opened As String() = ListAndModify(Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, "Opportunity", "OPPORTUNITY Opportunity Name", GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
                                                Function(App) App.ApplicationState.CurrentOpportunity.Name)
-        Assert.Equal({"Proposal", "Qualified"}, Opened.Take(2).OrderBy(Function(S) S).ToArray())
-        Assert.Equal(If(Opened(0) = "Qualified", "Kitchen fit-out", "Tool supply 2025"), Opened(2))
+        Assert.Equal({"Kitchen fit-out", "Tool supply 2025"}, Opened.Take(2).OrderBy(Function(S) S).ToArray())
+        Assert.Equal(Opened(0), Opened(2))
     End Sub
 
     ''' <summary>

@@ -7,7 +7,7 @@ namespace Act.Framework.Opportunities
     {
         internal static readonly string[] SystemFields = { "Record Manager", "Record Creator", "CREATEUSERNAME", "EDITUSERNAME",
             "CREATE_DATE", "EDIT_DATE", "ESTIMATED_CLOSE_DATE", "ACTUAL_CLOSE_DATE", "DAYS_OPEN", "PROBABILITY_OF_CLOSE",
-            "WEIGHTED_TOTAL", "Total", "GROSS_MARGIN", "Private", "Access_Level", "ASSOCIATED_WITH", "PROCESS" };
+            "WEIGHTED_TOTAL", "Total", "GROSS_MARGIN", "Private", "Access_Level", "ASSOCIATED_WITH", "PROCESS", "Contact", "Company" };
 
         public OpportunityFieldDescriptor() { }
 
@@ -35,6 +35,10 @@ namespace Act.Framework.Opportunities
                 case "Private": return o.IsPrivate;
                 case "Access_Level": return o.AccessType;
                 case "PROCESS": return o.Stage == null || o.Stage.Process == null ? null : o.Stage.Process.Name;
+                case "Contact": case "Company":
+                    // the opportunity's (first) contact, and that contact's company
+                    foreach (Act.Framework.Contacts.Contact c in o.GetContacts(null)) return StoreColumn == "Contact" ? c.FullName : c.Company;
+                    return null;
                 case "ASSOCIATED_WITH":
                     System.Collections.Generic.List<string> names = new System.Collections.Generic.List<string>();
                     foreach (Act.Framework.Contacts.Contact c in o.GetContacts(null)) names.Add(c.FullName);
