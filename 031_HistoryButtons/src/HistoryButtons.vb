@@ -438,8 +438,8 @@ Public Class HistoryButtons
                     Dim ContactHistories As New frmRecordHistoryExtended(HostApplication, HostFramework, Preferences, f)
                     ContactHistories.Show()
                 Else
-                    ' Start and end are both now and the outcome is empty. Nothing is stored until
-                    ' Update is called.
+                    ' Start and end are both now and the outcome is empty. CreateHistory records it;
+                    ' Update writes the same history again.
                     Dim h As Act.Framework.Histories.History = HostFramework.Histories.CreateHistory(HostApplication.ApplicationState.CurrentContact, Guid.Empty, f, False, Date.Now, Date.Now, OutcomeName, OutcomeDescription, Nothing)
                     h.Update()
                 End If

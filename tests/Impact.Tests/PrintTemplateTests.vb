@@ -11,8 +11,8 @@ Imports Xunit
 ''' </summary>
 Public Class PrintTemplateTests
 
-    Private Shared Function Run(ByVal Job As String) As String()
-        Dim Data As String = Host.SampleCopy()
+    Private Shared Function Run(ByVal Job As String, Optional ByVal Data As String = Nothing) As String()
+        If Data Is Nothing Then Data = Host.SampleCopy()
         File.WriteAllText(Data, File.ReadAllText(Data).Replace("</ActDatabase>", "<Preference><Key>General/DefaultWordProcessor</Key><Value>ACT</Value></Preference></ActDatabase>"))
         Return DomainHand.Run(Of PrintHand, String())(Data, Sub(Hand) Hand.Arm(Job), Function(Hand) Hand.Noted.ToArray())
     End Function
@@ -23,10 +23,19 @@ Public Class PrintTemplateTests
         Assert.Equal({"Template Editor - Letter.TPL:Dear <Contact>,"}, Run("UiBtnModify"))
     End Sub
 
-    ''' <summary>Create merges the template with the record's contact; the document opens in the editor with its name.</summary>
+    ''' <summary>
+    ''' Create merges the template with the record's contact; the document opens in the editor with its name. Attached to
+    ''' the contact (the dialog's Attach is on by default), it is recorded as one history of that contact.
+    ''' </summary>
     <Fact>
     Public Sub CreateOpensTheMergedDocumentInTheEditor()
-        Assert.Equal({"Document Editor - Letter.WPA:Dear Alex Reed,"}, Run("btnCreate"))
+        Dim Data As String = Host.SampleCopy()
+        Assert.Equal({"Document Editor - Letter.WPA:Dear Alex Reed,"}, Run("btnCreate", Data))
+        Dim Framework As New Act.Framework.ActFramework
+        Framework.LogOn(Data, "Alex Reed", "")
+        Dim Histories As Act.Framework.Histories.HistoryList = Framework.Histories.GetHistories(Nothing, Framework.Contacts.GetMyRecord())
+        Assert.Equal(1, Histories.Count)
+        Assert.EndsWith("Letter.WPA", Histories(0).Regarding)
     End Sub
 
 End Class

@@ -17,7 +17,7 @@ namespace Act.Framework.Histories
         /// <summary>The user (contact ID) who recorded the history.</summary>
         public System.Guid CreateUserID { get { return Record.Get("CreateUserID", System.Guid.Empty); } set { Record.Set("CreateUserID", value); } }
 
-        /// <summary>Writes the history to the database (a new one is added).</summary>
+        /// <summary>Writes the history to the database (a new one is added; one already written is written again).</summary>
         public void Update() { Record.Update(); }
 
         /// <summary>When the history was recorded (its CreateDate; its start time where it has none).</summary>

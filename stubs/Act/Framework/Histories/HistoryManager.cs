@@ -72,34 +72,34 @@ namespace Act.Framework.Histories
             return null;
         }
 
-        /// <summary>A new history of the contact, without an attachment; its Update() writes it to the database.</summary>
+        /// <summary>A new history of the contact, without an attachment, written to the database as it is made (its Update() writes the same history again).</summary>
         public History CreateHistory(Act.Framework.Contacts.Contact contact, Guid activityId, HistoryType historyType, bool isPrivate,
             DateTime startTime, DateTime endTime, string regarding, string details)
         {
-            return Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, null);
+            return Written(Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, null));
         }
 
-        /// <summary>A new history of the contact; its Update() writes it to the database.</summary>
+        /// <summary>A new history of the contact, written to the database as it is made (its Update() writes the same history again).</summary>
         public History CreateHistory(Act.Framework.Contacts.Contact contact, Guid activityId, HistoryType historyType, bool isPrivate,
             DateTime startTime, DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment)
         {
-            return Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, attachment);
+            return Written(Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, attachment));
         }
 
-        /// <summary>A new history of the contact and the opportunity, without an attachment; its Update() writes it to the database.</summary>
+        /// <summary>A new history of the contact and the opportunity, without an attachment, written to the database as it is made (its Update() writes the same history again).</summary>
         public History CreateHistory(Act.Framework.Contacts.Contact contact, Act.Framework.Opportunities.Opportunity opportunity, Guid activityId,
             HistoryType historyType, bool isPrivate, DateTime startTime, DateTime endTime, string regarding, string details)
         {
             History history = Create(new[] { contact }, historyType, isPrivate, startTime, endTime, regarding, details, null);
             if (opportunity != null) history.OpportunityList = new Act.Framework.Opportunities.OpportunityList(new[] { opportunity });
-            return history;
+            return Written(history);
         }
 
-        /// <summary>A new history of the contacts; its Update() writes it to the database.</summary>
+        /// <summary>A new history of the contacts, written to the database as it is made (its Update() writes the same history again).</summary>
         public History CreateHistory(Act.Framework.Contacts.ContactList contacts, Guid activityId, HistoryType historyType, bool isPrivate,
             DateTime startTime, DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment)
         {
-            return Create(contacts, historyType, isPrivate, startTime, endTime, regarding, details, attachment);
+            return Written(Create(contacts, historyType, isPrivate, startTime, endTime, regarding, details, attachment));
         }
 
         /// <summary>A new, empty history (now, no type, no records); the caller sets it and Update() writes it.</summary>
@@ -136,6 +136,13 @@ namespace Act.Framework.Histories
             r.Set("IsPrivate", isPrivate);
             r.Set("Attachment", attachment == null ? null : attachment.FileName);
             return new History(r);
+        }
+
+        /// <summary>The history, written to the database (a new row the first time, the same row after).</summary>
+        private static History Written(History history)
+        {
+            history.Update();
+            return history;
         }
 
         /// <summary>The histories recorded when the activity was cleared (their ActivityID is its ID), newest first.</summary>
@@ -217,7 +224,7 @@ namespace Act.Framework.Histories
             return all.ToArray();
         }
 
-        /// <summary>A new history of the contacts, groups, companies and opportunities; its Update() writes it to the database.</summary>
+        /// <summary>A new history of the contacts, groups, companies and opportunities, written to the database as it is made (its Update() writes the same history again).</summary>
         public History CreateHistory(Act.Framework.Contacts.ContactList contacts, Act.Framework.Groups.GroupList groups,
             Act.Framework.Companies.CompanyList companies, Act.Framework.Opportunities.OpportunityList opportunities, HistoryType historyType,
             bool isPrivate, DateTime startTime, DateTime endTime, string regarding, string details, Act.Framework.SupplementalFiles.Attachment attachment)
@@ -226,7 +233,7 @@ namespace Act.Framework.Histories
             history.GroupList = groups;
             history.CompanyList = companies;
             history.OpportunityList = opportunities;
-            return history;
+            return Written(history);
         }
 
         /// <summary>As the overload above, of the activity given, recorded by the first user and managed by the second
@@ -240,7 +247,7 @@ namespace Act.Framework.Histories
             history.Record.Set("ActivityID", activityId);
             history.Record.Set("CreateUserID", createUserId);
             history.ManageUserID = manageUserId;
-            return history;
+            return Written(history);
         }
 
         /// <summary>A new history of the groups, of the activity given, recorded and managed by the user given (the ID of
