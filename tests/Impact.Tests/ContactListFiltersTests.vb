@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -7,8 +8,8 @@ Imports Xunit
 ''' </summary>
 Public Class ContactListFiltersTests
 
-    Private Shared Function Run(ByVal Job As String) As String()
-        Return DomainHand.Run(Of ListHand, String())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Job), Function(Hand) Hand.Texts)
+    Private Shared Function Run(ByVal Job As String, Optional ByVal Data As String = Nothing) As String()
+        Return DomainHand.Run(Of ListHand, String())(If(Data, Host.SampleCopy()), Sub(Hand) Hand.Arm(Job), Function(Hand) Hand.Texts)
     End Function
 
     ''' <summary>
@@ -18,6 +19,23 @@ Public Class ContactListFiltersTests
     <Fact>
     Public Sub ContactListOffersDateRanges()
         Assert.Equal({"All Dates", "Today", "Tomorrow", "Yesterday"}, Run("contacts").Take(4).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' In the Demo mode, on a data file whose City field has a pick list of the cities (as ACT! binds one to a field):
+    ''' picked for the contact list's first filter panel, the panel lists the cities, and Riverton left ticked alone
+    ''' narrows the list to its contacts.
+    ''' </summary>
+    <Fact>
+    Public Sub ContactListNarrowsToTheCityTickedInItsFilterPanel()
+        Dim Data As String = Host.SampleCopy()
+        Dim File As XElement = XElement.Load(Data)
+        For Each City As String In {"Springfield", "Riverton", "Lakeside"}
+            File.Add(New XElement("PickList", New XElement("ID", Guid.NewGuid()), New XElement("Name", "Cities"), New XElement("Item", City)))
+        Next
+        File.Elements("Field").First(Function(F) F.Element("Column").Value = "BUSINESS_CITY").Add(New XElement("PickList", "Cities"))
+        File.Save(Data)
+        Assert.Equal({"Lee Carter", "Sam Ortiz"}, Run("cities", Data))
     End Sub
 
     ''' <summary>
@@ -58,14 +76,15 @@ Public Class ListHand
 
     Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         Host.Pump(1500)
-        FindPlugin(App, If(Job = "contacts", "Demo", "Full"))
-        If Job <> "contacts" Then
+        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities"
+        FindPlugin(App, If(Contacts, "Demo", "Full"))
+        If Not Contacts Then
             Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", If(Job = "company", Act.Framework.CustomEntities.ParentEntity.Company, Act.Framework.CustomEntities.ParentEntity.Contact), True, "Customer projects", Nothing)
             Invoke("PreferencesSaved")
         Else
             Invoke("AddhandlersToolkit")
         End If
-        Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & If(Job <> "contacts", ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS", ".MasterSwitch.Act.UI.IContactListView"))
+        Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & If(Not Contacts, ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS", ".MasterSwitch.Act.UI.IContactListView"))
         If Job = "custom" Then
             Invoke("CustomViewsUpdateUI")
             Host.MenuItem(App, "act-ui://com.act/application/menu/view/PROJECTS").PerformClick()
@@ -92,9 +111,19 @@ Public Class ListHand
         Else
             App.UIContactManager.ShowListView()
             Host.Pump(500)
-            Dim View As Control = Host.Find(App, "usrViewContactList")
+            Dim View As Gallanex.Common.Views.usrViewGeneric = CType(Host.Find(App, "usrViewContactList"), Gallanex.Common.Views.usrViewGeneric)
             Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_DateRange"), Janus.Windows.GridEX.GridEX)
             Texts = Enumerable.Range(0, Grid.RowCount).Select(Function(I) CStr(Grid.GetRow(I).DataRow.Key)).ToArray()
+            If Job = "cities" Then
+                ' City picked for the first filter panel, Riverton alone ticked in its list (then the panel's handler of a changed tick)
+                Dim PickLists As ComboBox = CType(Host.Find(View, "cboFilterPickLists1"), ComboBox)
+                PickLists.SelectedItem = PickLists.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed)().First(Function(I) I.Text = "City")
+                For Each Row As Janus.Windows.GridEX.GridEXRow In CType(Host.Find(View, "GridEX_Custom1"), Janus.Windows.GridEX.GridEX).GetRows()
+                    Row.IsChecked = CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton"
+                Next
+                GetType(Gallanex.Common.Views.usrViewGeneric).GetMethod("GridEX_Custom1_CellValueChanged", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(View, {Nothing, Nothing})
+                Texts = CType(CType(Host.Find(View, "GridEX"), Janus.Windows.GridEX.GridEX).DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("CONTACT Contact"))).ToArray()
+            End If
         End If
     End Sub
 

@@ -28,8 +28,8 @@ Public Class LicensedViewsTests
                       "GroupDetail:UsrViewTaskListGroupDetails"}, Noted(0))
         Assert.Equal({"frmImporter"}, Noted(1))
         Assert.Equal({"Call", "Meeting", "To-do"}, Noted(2))
-        ' the lists' rows, read by SQL through ACT!'s OLE DB provider from the sample database
-        Assert.Equal({"ContactList:5", "CompanyList:2", "GroupList:2"}, Noted(3))
+        ' the lists' rows, read by SQL through ACT!'s OLE DB provider from the sample database; the group list names its groups
+        Assert.Equal({"ContactList:5", "CompanyList:2", "GroupList:2", "GroupList Name:Customers,Staff"}, Noted(3))
     End Sub
 
     ''' <summary>
@@ -141,6 +141,9 @@ Public Class LicensedHand
                     If Own IsNot Nothing AndAlso Not Own.IsDisposed Then Shown.Add(V.Key & ":" & Own.Name)
                     Dim List As Gallanex.Common.Views.usrGridExGeneric = If(Own Is Nothing, Nothing, TryCast(Host.Find(Own, "usrGridExGeneric"), Gallanex.Common.Views.usrGridExGeneric))
                     If List IsNot Nothing AndAlso TypeOf List.GridEX.DataSource Is DataTable Then Listed.Add(V.Key & ":" & CType(List.GridEX.DataSource, DataTable).Rows.Count)
+                    ' the group list's name column (its default layout names the field GROUP_NAME, ACT!'s alias of Group Name)
+                    Dim Name As Janus.Windows.GridEX.GridEXColumn = If(List Is Nothing OrElse V.Key <> "GroupList", Nothing, List.GridEX.RootTable.Columns.Cast(Of Janus.Windows.GridEX.GridEXColumn).FirstOrDefault(Function(C) C.Visible AndAlso C.Caption = "Name"))
+                    If Name IsNot Nothing Then Listed.Add(V.Key & " Name:" & String.Join(",", Enumerable.Range(0, List.GridEX.RowCount).Select(Function(I) CStr(CType(List.GridEX.GetRow(I).DataRow, DataRowView)(Name.DataMember)))))
                 Next
                 Host.MenuItem(App, "act-ui://com.act/application/menu/file/ImportIntoCustomTables").PerformClick()
                 Host.Pump(500)

@@ -88,45 +88,6 @@ Public Class GenericViewTests
     End Function
 
     ''' <summary>
-    ''' The City field has a pick list of the cities (in the data file, as ACT! binds one to a field): picked for the
-    ''' view's first filter panel, the panel lists the cities, and a city left ticked alone narrows the list to its contacts.
-    ''' </summary>
-    <Fact>
-    Public Sub ContactViewNarrowsToTheCityTickedInItsFilterPanel()
-        Dim App As Act.UI.ActApplication = LogOn(Sub(Data As XElement)
-                                                     For Each City As String In {"Springfield", "Riverton", "Lakeside"}
-                                                         Data.Add(New XElement("PickList", New XElement("ID", Guid.NewGuid()), New XElement("Name", "Cities"), New XElement("Item", City)))
-                                                     Next
-                                                     Data.Elements("Field").First(Function(F) F.Element("Column").Value = "BUSINESS_CITY").Add(New XElement("PickList", "Cities"))
-                                                 End Sub)
-        Try
-            Using form As New Form
-                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
-                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
-                Dim View As New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
-                                               Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty)
-                form.Controls.Add(View)
-                form.Show()
-                View.RefreshList(True)
-
-                Dim PickLists As ComboBox = DirectCast(View.Controls.Find("cboFilterPickLists1", True)(0), ComboBox)
-                PickLists.SelectedItem = PickLists.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed)().First(Function(I) I.Text = "City")
-                Dim Cities As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX_Custom1", True)(0), Janus.Windows.GridEX.GridEX)
-                For Each Row As Janus.Windows.GridEX.GridEXRow In Cities.GetRows()
-                    Row.IsChecked = CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton"
-                Next
-                ' the panel's handler of a changed tick
-                GetType(usrViewGeneric).GetMethod("GridEX_Custom1_CellValueChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(View, {Nothing, Nothing})
-
-                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
-                Assert.Equal({"Lee Carter", "Sam Ortiz"}, Names(Grid))
-            End Using
-        Finally
-            App.Close()
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' The opportunity list made as the plug-in makes its contact, company and group lists: it lists the sample
     ''' opportunities by name in its default layout's name column (their rows read through ACT!'s OLE DB provider),
     ''' and Modify on a row opens that opportunity in the host.

@@ -106,7 +106,16 @@ namespace Act.Framework
         internal void Save()
         {
             Data.AcceptChanges();
+            // The file's rows of the tables not made yet (those made on first use, ReadRows) stay in it.
+            List<System.Xml.Linq.XElement> unread = new List<System.Xml.Linq.XElement>();
+            if (System.IO.File.Exists(Path))
+                foreach (System.Xml.Linq.XElement row in System.Xml.Linq.XElement.Load(Path).Elements())
+                    if (!Data.Tables.Contains(row.Name.LocalName)) unread.Add(row);
             Data.WriteXml(Path, XmlWriteMode.IgnoreSchema);
+            if (unread.Count == 0) return;
+            System.Xml.Linq.XElement file = System.Xml.Linq.XElement.Load(Path);
+            file.Add(unread);
+            file.Save(Path);
         }
     }
 }
