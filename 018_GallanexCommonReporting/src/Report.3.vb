@@ -251,7 +251,8 @@ Partial Public Class Report
             detail.Height = 20
             detail.Name = MasterBandName & "_detail"
 
-            Dim HeaderBand As New ReportHeaderBand
+            ' The band of the column headers: AddColumnAndHeader puts each header label in the page header.
+            Dim HeaderBand As New PageHeaderBand
             HeaderBand.Height = 20
             HeaderBand.Name = MasterBandName & "_header"
 

@@ -110,8 +110,6 @@ Partial Public Class frmImpactReportDesigner
 
         End If
 
-        LoadPreferences()
-
         Try
             ' ACT! MODE ONLY
             If IsLoggedOn Then
@@ -136,6 +134,10 @@ Partial Public Class frmImpactReportDesigner
         Catch ex As Exception
             LogError.Write(ex, "LoginToACTDatabase:CurrentUserCount")
         End Try
+
+        ' After the user's role is known: the report list it shows (and the wizard it offers on an empty one) opens
+        ' reports as far as the role allows.
+        LoadPreferences()
         Catch ex As Exception
             LogError.Write(ex, "LoginToACTDatabase")
         End Try

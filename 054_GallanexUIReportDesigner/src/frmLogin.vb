@@ -58,8 +58,9 @@ Public Class frmLogin
 
                     Dim dr As DialogResult = fbd.ShowDialog()
                     If dr = Windows.Forms.DialogResult.OK Then
-                        Me.Preferences.SetValue("SuppFolderPath." & CurrentDatabase, fbd.SelectedPath)
-                        Return fbd.SelectedPath
+                        ' The folder ends in a separator, as the other answers do (the caller appends "Gallanex\ReportsX\").
+                        Me.Preferences.SetValue("SuppFolderPath." & CurrentDatabase, fbd.SelectedPath & "\")
+                        Return fbd.SelectedPath & "\"
                     Else
                         ' Cancelling the folder dialog saves nothing, so the user is asked again
                         ' on the next read.

@@ -4,7 +4,8 @@
 // ACTIVITY, HISTORY, NOTE, PRODUCT_SERVICE (also the view PRODUCT), the custom tables ...) keyed <TABLE>ID, with a column for each of its
 // fields (upper case; also under its display name and alias where the Field rows give one; NULL where a record holds
 // no value); the stand-in's lists of linked records (ContactIDs, ...) are link tables (GROUP_CONTACT, CONTACT_HISTORY,
-// COMPANY_CONTACT, ...); ACT_COLUMNS lists the tables' columns.
+// COMPANY_CONTACT, ...); ACT_COLUMNS lists the tables' columns (a field's length and decimal places: its Field row's
+// Length where it gives one, else what its values need).
 using System;
 using System.Collections.Generic;
 using System.Data.Common;
@@ -53,6 +54,7 @@ namespace OleDbProviders
             internal readonly Dictionary<string, string> Types = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
             internal readonly Dictionary<string, string> ActTypes = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
             internal readonly Dictionary<string, string> Display = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+            internal readonly Dictionary<string, int> Lengths = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase);
             internal readonly Dictionary<string, string> Aliases = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase); // alias -> column
             internal readonly List<Dictionary<string, string>> Rows = new List<Dictionary<string, string>>();
         }
@@ -86,7 +88,7 @@ namespace OleDbProviders
             {
                 Table = Text(f.Element("Table") ?? new XElement("x")), Column = Text(f.Element("Column") ?? new XElement("x")),
                 Display = Text(f.Element("DisplayName") ?? new XElement("x")), Alias = Text(f.Element("Alias") ?? new XElement("x")),
-                Type = Text(f.Element("DataType") ?? new XElement("x"))
+                Type = Text(f.Element("DataType") ?? new XElement("x")), Length = Text(f.Element("Length") ?? new XElement("x"))
             }).Where(f => f.Table != null && f.Column != null).ToList();
             var customTables = root.Elements("CustomTable").Select(c => Text(c.Element("Name") ?? new XElement("x"))).Where(n => n != null).ToList();
 
@@ -155,6 +157,8 @@ namespace OleDbProviders
                 AddColumn(t, column);
                 if (f.Type != null) t.ActTypes[column] = f.Type.ToUpperInvariant();
                 if (f.Display != null) t.Display[column] = f.Display;
+                int length;
+                if (int.TryParse(f.Length, NumberStyles.Integer, CultureInfo.InvariantCulture, out length)) t.Lengths[column] = length;
                 foreach (string a in new[] { f.Display, f.Alias })
                     if (a != null) { t.Aliases[a] = column; t.Aliases[a.Replace(" ", "_")] = column; }
             }
@@ -420,12 +424,13 @@ namespace OleDbProviders
         private static void CreateColumns(SqliteConnection db, IEnumerable<Table> tables)
         {
             Run(db, "CREATE TABLE ACT_COLUMNS (PROVIDER_VIEWNAME TEXT COLLATE NOCASE, VIEWNAME TEXT COLLATE NOCASE, FUNCTIONCOLUMN TEXT COLLATE NOCASE, " +
-                    "COLUMNNAME TEXT COLLATE NOCASE, DISPLAYNAME TEXT COLLATE NOCASE, ACTDATATYPE TEXT COLLATE NOCASE, PHYDATATYPE TEXT COLLATE NOCASE, ISDISPLAYED BIT)");
+                    "COLUMNNAME TEXT COLLATE NOCASE, DISPLAYNAME TEXT COLLATE NOCASE, ACTDATATYPE TEXT COLLATE NOCASE, PHYDATATYPE TEXT COLLATE NOCASE, ISDISPLAYED BIT, " +
+                    "LENGTH INTEGER, DECIMALPRECISION INTEGER)");
             using (SqliteTransaction tx = db.BeginTransaction())
             {
                 foreach (Table t in tables)
                 {
-                    Run(db, "INSERT INTO ACT_COLUMNS VALUES (?, ?, ?, ?, ?, ?, ?, ?)", t.Name, t.Name, t.Key, t.Key, t.Key, "KEYID", "uniqueidentifier", 0);
+                    Run(db, "INSERT INTO ACT_COLUMNS VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", t.Name, t.Name, t.Key, t.Key, t.Key, "KEYID", "uniqueidentifier", 0, DBNull.Value, DBNull.Value);
                     foreach (string c in t.Columns)
                     {
                         string display, act;
@@ -433,7 +438,12 @@ namespace OleDbProviders
                         if (!t.ActTypes.TryGetValue(c, out act))
                             act = t.Types[c] == "DATETIME" ? "DATE" : t.Types[c] == "NUMERIC" ? "NUMBER" : t.Types[c] == "BIT" ? "YESNO" : t.Types[c] == "GUID" ? "KEYID" : "CHARACTER";
                         string phy = t.Types[c] == "DATETIME" ? "datetime" : t.Types[c] == "NUMERIC" ? "decimal" : t.Types[c] == "BIT" ? "bit" : t.Types[c] == "GUID" ? "uniqueidentifier" : "nvarchar";
-                        Run(db, "INSERT INTO ACT_COLUMNS VALUES (?, ?, ?, ?, ?, ?, ?, ?)", t.Name, t.Name, c, c, display, act, phy, 1);
+                        // a text field's length: its Field row's, else its longest value's; a number's decimal places: the most any value has
+                        var values = t.Rows.Select(r => { string v; r.TryGetValue(c, out v); return v; }).Where(v => v != null).ToList();
+                        int length;
+                        object size = t.Lengths.TryGetValue(c, out length) ? length : t.Types[c] == "TEXT" ? (object)values.Select(v => v.Length).DefaultIfEmpty(0).Max() : DBNull.Value;
+                        object places = t.Types[c] == "NUMERIC" ? (object)values.Select(v => v.Contains('.') ? v.Length - v.IndexOf('.') - 1 : 0).DefaultIfEmpty(0).Max() : DBNull.Value;
+                        Run(db, "INSERT INTO ACT_COLUMNS VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", t.Name, t.Name, c, c, display, act, phy, 1, size, places);
                     }
                 }
                 tx.Commit();

@@ -101,8 +101,8 @@ Public Class ReportDataTests
         Using Designer As New Gallanex.UI.ReportDesigner.frmImpactReportDesigner()
             Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
             Designer.GetType().GetMethod("LoadPreferences", Flags).Invoke(Designer, Nothing)
-            ' The supplemental folder the user picked for the database before (the data file names no server).
-            CType(Designer.GetType().GetField("PreferencesStandAlone", Flags).GetValue(Designer), Preferences_StandAlone).SetValue("SuppFolderPath.", Supplemental)
+            ' The supplemental folder the user picked for the database (named "sample" in its file) before (the data file names no server).
+            CType(Designer.GetType().GetField("PreferencesStandAlone", Flags).GetValue(Designer), Preferences_StandAlone).SetValue("SuppFolderPath.sample", Supplemental)
             OnWindow("frmLogin", Sub(F)
                                      Find(F, "UsernameTextBox").Text = "Alex Reed"
                                      CType(Find(F, "uiBtnOK"), Button).PerformClick()
@@ -112,6 +112,68 @@ Public Class ReportDataTests
             Dim Grid As Janus.Windows.GridEX.GridEX = CType(Find(Designer, "GridExReports"), Janus.Windows.GridEX.GridEX)
             Assert.Equal(1, Grid.RowCount)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The report designer program, logged on to the sample database through its log-on window (behind its trial check;
+    ''' the database's name from its file, the reports folder in its supplemental files), makes a report with the wizard
+    ''' its log-on offers on the empty reports folder (Contact, two of its fields): the .repx is written to the folder and
+    ''' opens in the designer with those fields on it; Run on it previews the sample contacts. ACT! saved the database in
+    ''' between, which keeps its name.
+    ''' </summary>
+    <Fact>
+    Public Sub WizardReportOpensWithItsFieldsAndRunsOnTheContacts()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "rw-" & Guid.NewGuid().ToString("N"))
+        Dim DataFile As String = Path.Combine(Folder, "sample.xml")
+        Directory.CreateDirectory(Path.Combine(Folder, "sample-database files"))
+        Framework.Contacts.GetMyRecord().Update()
+        File.Copy(New System.Data.Common.DbConnectionStringBuilder() With {.ConnectionString = Framework.CurrentACTOLEDB2}("Data Source").ToString(), DataFile)
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using Designer As New Gallanex.UI.ReportDesigner.frmImpactReportDesigner()
+            Dim Item As Func(Of String, DevExpress.XtraBars.BarItem) = Function(Name) CType(Designer.GetType().GetProperty(Name, Flags).GetValue(Designer), DevExpress.XtraBars.BarItem)
+            OnWindow("frmLogin", Sub(F)
+                                     Find(F, "UsernameTextBox").Text = "Alex Reed"
+                                     CType(Find(F, "uiBtnOK"), Button).PerformClick()
+                                 End Sub)
+            ' The reports folder is empty: the log-on offers the wizard.
+            OnWindow("MessageBoxForm", Sub(F) Descendants(F).OfType(Of Button)().First(Function(B) B.Text.Replace("&", "") = "Yes").PerformClick())
+            OnWindow("frmWizard", Sub(F)
+                                      CType(Find(F, "lstParentTable"), ListBox).SelectedItem = "CONTACT"
+                                      CType(Find(F, "uiBtnNext"), Button).PerformClick()
+                                      CType(Find(F, "uiBtnNext"), Button).PerformClick()
+                                      Dim Fields As ListBox = CType(Find(F, "lbAvailParentFields"), ListBox)
+                                      For Each Column As String In {"FULLNAME", "BUSINESS_CITY"}
+                                          Fields.SelectedItem = Fields.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed).First(Function(O) O.Value.ToString() = Column)
+                                          CType(Find(F, "uibtnAdd_Parent"), Button).PerformClick()
+                                      Next
+                                      CType(Find(F, "uiBtnNext"), Button).PerformClick()
+                                      Find(F, "txtReportName").Text = "Contact list"
+                                      CType(Find(F, "uiBtnNext"), Button).PerformClick()
+                                      CType(Find(F, "uiBtnFinish"), Button).PerformClick()
+                                  End Sub)
+            Designer.GetType().GetMethod("ACTLogin", Flags).Invoke(Designer, {DataFile, ""})
+
+            Dim Repx As String = Path.Combine(Folder, "sample-database files", "Gallanex", "ReportsX", "Contact list.repx")
+            Assert.True(File.Exists(Repx))
+            Dim Open As frmReportDesigner = CType(Designer.GetType().GetField("aryfrmReportDesigner", Flags).GetValue(Designer), ArrayList).Cast(Of frmReportDesigner).Single()
+            Dim Opened As XtraReportACT = CType(GetType(frmReportDesigner).GetProperty("Report", Flags).GetValue(Open), XtraReportACT)
+            Dim Bound As String() = Opened.Bands(DevExpress.XtraReports.UI.BandKind.Detail).Controls.Cast(Of DevExpress.XtraReports.UI.XRControl).Select(Function(C) C.DataBindings("Text").DataMember).ToArray()
+            Assert.Equal({"CONTACT.FULLNAME", "CONTACT.BUSINESS_CITY"}, Bound)
+            Open.Dispose()
+            ImpactReportDesignerTests.CloseOpeningReportWindows()
+
+            Dim Preview As String = Path.Combine(Folder, "preview.csv")
+            OnWindow("frmRun", Sub(F)
+                                   Descendants(Find(F, "RibbonControl1")).OfType(Of RadioButton)().First(Function(T) T.Text = "Print Preview").PerformClick()
+                                   CType(Find(F, "PrintControl1"), DevExpress.XtraPrinting.Control.PrintControl).PrintingSystem.ExportToCsv(Preview, New DevExpress.XtraPrinting.CsvExportOptions())
+                                   F.Close()
+                               End Sub)
+            CType(Find(Designer, "GridExReports"), Janus.Windows.GridEX.GridEX).Row = 0
+            Item("mnu_runReport").PerformClick()
+            Assert.Equal({"FULLNAME,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Sam Ortiz,Riverton", "Lee Carter,Riverton", "Pat Nguyen,Lakeside"}, IO.File.ReadAllLines(Preview))
+        End Using
+        Directory.Delete(Folder, True)
     End Sub
 
 End Class

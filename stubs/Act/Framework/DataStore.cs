@@ -11,6 +11,9 @@ namespace Act.Framework
         internal readonly DataSet Data = new DataSet("ActDatabase");
         internal readonly string Path;
 
+        /// <summary>The database's name, as a .pad file carries it: the NAME attribute of the data file's root (null for none).</summary>
+        private readonly string Name;
+
         /// <summary>The user logged on to the database (who creates and edits records).</summary>
         internal Guid CurrentUserID;
 
@@ -41,6 +44,7 @@ namespace Act.Framework
             AddDefinedColumns(path);
             Data.ReadXml(path, XmlReadMode.IgnoreSchema);
             Data.AcceptChanges();
+            using (System.Xml.XmlTextReader file = new System.Xml.XmlTextReader(path)) { file.MoveToContent(); Name = file.GetAttribute("NAME"); }
         }
 
         private void AddTable(string name, params string[] columns)
@@ -107,6 +111,16 @@ namespace Act.Framework
         {
             Data.AcceptChanges();
             Data.WriteXml(Path, XmlWriteMode.IgnoreSchema);
+            KeepName();
+        }
+
+        /// <summary>Puts the database's name back on the data file's root, which WriteXml writes without it.</summary>
+        private void KeepName()
+        {
+            if (Name == null) return;
+            System.Xml.Linq.XDocument file = System.Xml.Linq.XDocument.Load(Path);
+            file.Root.SetAttributeValue("NAME", Name);
+            file.Save(Path);
         }
     }
 }

@@ -8,7 +8,16 @@ namespace DevExpress.XtraBars
         public event System.EventHandler<ItemClickEventArgs> ItemClick;
 
         public string Caption { get; set; }
-        public bool Enabled { get; set; } = true;
+        private bool enabled = true;
+
+        /// <summary>Whether the item takes clicks; a change is shown at once by the buttons drawn for it (EnabledChanged).</summary>
+        public bool Enabled
+        {
+            get { return enabled; }
+            set { if (enabled == value) return; enabled = value; EnabledChanged?.Invoke(this, System.EventArgs.Empty); }
+        }
+
+        internal event System.EventHandler EnabledChanged;
         public string Name { get; set; }
         public int Id { get; set; }
         public int LargeWidth { get; set; }

@@ -53,10 +53,12 @@ namespace DevExpress.XtraBars.Ribbon
         public object ApplicationButtonDropDownControl { get; set; }
 
         /// <summary>Lays out a tab per visible page (a click selects the page) and the selected page (else the first
-        /// visible one): one button per visible item of its visible groups; a button click raises the item's ItemClick.</summary>
+        /// visible one): one button per visible item of its visible groups, enabled as the item is (also when that
+        /// changes later); a button click raises the item's ItemClick.</summary>
         public void RefreshItems()
         {
-            strip.Controls.Clear();
+            // the buttons are disposed, so that they stop following their items' Enabled
+            foreach (System.Windows.Forms.Control old in new System.Collections.ArrayList(strip.Controls)) old.Dispose();
             tabs.Controls.Clear();
             RibbonPage shown = selectedPage != null && selectedPage.Visible && Pages.Contains(selectedPage) ? selectedPage : Pages.Find(p => p.Visible);
             foreach (RibbonPage page in Pages)
@@ -86,6 +88,9 @@ namespace DevExpress.XtraBars.Ribbon
                             Tag = item
                         };
                         button.Click += (sender, e) => item.PerformClick();
+                        System.EventHandler follow = (sender, e) => button.Enabled = item.Enabled;
+                        item.EnabledChanged += follow;
+                        button.Disposed += (sender, e) => item.EnabledChanged -= follow;
                         strip.Controls.Add(button);
                     }
                 }

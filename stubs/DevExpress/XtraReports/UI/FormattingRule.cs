@@ -4,7 +4,8 @@ namespace DevExpress.XtraReports.UI
     public class FormattingRule : System.ComponentModel.Component
     {
         public string Name { get; set; }
-        public string Condition { get; set; }
+        /// <summary>The rule's condition (empty until set).</summary>
+        public string Condition { get; set; } = "";
 
         /// <summary>The look a control takes where the condition holds.</summary>
         public Formatting Formatting { get; } = new Formatting();
