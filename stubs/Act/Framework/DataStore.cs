@@ -11,6 +11,9 @@ namespace Act.Framework
         internal readonly DataSet Data = new DataSet("ActDatabase");
         internal readonly string Path;
 
+        /// <summary>The database's name, as a .pad file carries it: the NAME attribute of the data file's root (null for none).</summary>
+        private readonly string Name;
+
         /// <summary>The user logged on to the database (who creates and edits records).</summary>
         internal Guid CurrentUserID;
 
@@ -41,6 +44,7 @@ namespace Act.Framework
             AddDefinedColumns(path);
             Data.ReadXml(path, XmlReadMode.IgnoreSchema);
             Data.AcceptChanges();
+            using (System.Xml.XmlTextReader file = new System.Xml.XmlTextReader(path)) { file.MoveToContent(); Name = file.GetAttribute("NAME"); }
         }
 
         private void AddTable(string name, params string[] columns)
@@ -112,9 +116,11 @@ namespace Act.Framework
                 foreach (System.Xml.Linq.XElement row in System.Xml.Linq.XElement.Load(Path).Elements())
                     if (!Data.Tables.Contains(row.Name.LocalName)) unread.Add(row);
             Data.WriteXml(Path, XmlWriteMode.IgnoreSchema);
-            if (unread.Count == 0) return;
+            // The database's name goes back on the root, which WriteXml writes without it.
+            if (unread.Count == 0 && Name == null) return;
             System.Xml.Linq.XElement file = System.Xml.Linq.XElement.Load(Path);
             file.Add(unread);
+            if (Name != null) file.SetAttributeValue("NAME", Name);
             file.Save(Path);
         }
     }
