@@ -83,6 +83,31 @@ Public Class GenericViewTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The contact list builds its default colour rules (on City, ZIP code and State) into format conditions of its grid, none
+    ''' of them disabled (each rule reads its column's type to take its value).
+    ''' </summary>
+    <Fact>
+    Public Sub ContactViewBuildsItsDefaultColourRules()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Using form As New Form
+                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+                Dim View As New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+                                               Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty)
+                form.Controls.Add(View)
+                form.Show()
+                View.RefreshList(True)
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(View.Controls.Find("GridEX", True)(0), Janus.Windows.GridEX.GridEX)
+                Assert.Equal({"CA California Contacts", "City = New York", "Zip Code is Empty"}, Grid.RootTable.FormatConditions.Select(Function(C) C.Key).OrderBy(Function(K) K).ToArray())
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
     Private Shared Function Names(ByVal Grid As Janus.Windows.GridEX.GridEX) As String()
         Return DirectCast(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("CONTACT Contact"))).ToArray()
     End Function

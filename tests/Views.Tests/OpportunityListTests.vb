@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports System.Windows.Forms
 Imports Gallanex.Common.Views
@@ -32,6 +33,44 @@ Public Class OpportunityListTests
                 Next
                 Shown.Sort()
                 Assert.Equal(New String() {"Kitchen fit-out", "Tool supply 2025"}, Shown.ToArray())
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The list's default colour rule "Total > $10,000" (on the Total column) shows in the grid: the Total cell of the 12,000
+    ''' opportunity is drawn in the rule's back colour, that of the 4,500 one is not.
+    ''' </summary>
+    <Fact>
+    Public Sub ColourRuleColoursTheTotalOfTheRowItMatches()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form
+                Dim List As New UsrViewOpportunityList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.FilterView, GallanexEnumorators.EntityTabMode.Cases)
+                form.Controls.Add(List)
+                form.Show()
+                List.RefreshOpportunityListPlus()
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(List.Controls.Find("GridEX_Opps", True)(0), Janus.Windows.GridEX.GridEX)
+                Dim Rule As Janus.Windows.GridEX.GridEXFormatCondition = Grid.RootTable.FormatConditions.Single(Function(C) C.Key = "Total > $10,000")
+                Grid.ClearSelection()
+                Dim Total As Integer = Grid.Columns.Cast(Of DataGridViewColumn)().First(Function(C) C.DataPropertyName = "OPPORTUNITY Total").Index
+                Dim Shown As New Dictionary(Of String, Color)
+                Using Picture As New Bitmap(Grid.Width, Grid.Height)
+                    Grid.DrawToBitmap(Picture, New Rectangle(Point.Empty, Grid.Size))
+                    For Each Row As DataGridViewRow In Grid.Rows
+                        Dim Cell As Rectangle = Grid.GetCellDisplayRectangle(Total, Row.Index, True)
+                        Shown(CStr(DirectCast(Row.DataBoundItem, DataRowView)("OPPORTUNITY Name"))) = Picture.GetPixel(Cell.X + Cell.Width \ 2, Cell.Y + 2)
+                    Next
+                End Using
+                Assert.Equal(Rule.FormatStyle.BackColor.ToArgb(), Shown("Tool supply 2025").ToArgb())
+                Assert.NotEqual(Rule.FormatStyle.BackColor.ToArgb(), Shown("Kitchen fit-out").ToArgb())
             End Using
         Finally
             App.Close()

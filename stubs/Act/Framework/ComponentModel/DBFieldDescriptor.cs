@@ -60,7 +60,7 @@ namespace Act.Framework.ComponentModel
             }
         }
 
-        public Act.Framework.Database.FieldDataType ACTFieldType
+        public virtual Act.Framework.Database.FieldDataType ACTFieldType
         {
             get { return Store == null ? Act.Framework.Database.FieldDataType.Character : FieldSchema.DataType(Store, StoreTable, StoreColumn); }
         }

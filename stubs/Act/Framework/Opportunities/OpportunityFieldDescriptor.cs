@@ -13,6 +13,19 @@ namespace Act.Framework.Opportunities
 
         internal OpportunityFieldDescriptor(DataStore store, string column) : base(store, "Opportunity", column) { }
 
+        /// <summary>The field's ACT! data type: ACT!'s money system fields (Total, WEIGHTED_TOTAL, GROSS_MARGIN) are Currency.</summary>
+        public override Act.Framework.Database.FieldDataType ACTFieldType
+        {
+            get
+            {
+                switch (StoreColumn)
+                {
+                    case "Total": case "WEIGHTED_TOTAL": case "GROSS_MARGIN": return Act.Framework.Database.FieldDataType.Currency;
+                    default: return base.ACTFieldType;
+                }
+            }
+        }
+
         /// <summary>The field's value on an opportunity; a system field's from the opportunity itself.</summary>
         public override object GetValue(object entity)
         {

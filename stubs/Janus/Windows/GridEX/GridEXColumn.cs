@@ -32,7 +32,21 @@ namespace Janus.Windows.GridEX
 
         public GridEXTable Table { get; internal set; }
 
-        public Type Type { get; set; }
+        private Type type;
+
+        /// <summary>The type of the column's values, never null: as set, else that of the field it shows in the bound list,
+        /// else that of its DataTypeCode (Object while nothing tells it).</summary>
+        public Type Type
+        {
+            get
+            {
+                if (type != null) return type;
+                System.ComponentModel.PropertyDescriptor shown = Table == null ? null : Table.GetItemProperties().Find(DataMember ?? Key, true);
+                if (shown != null) return shown.PropertyType;
+                return dataTypeCode.HasValue && dataTypeCode.Value != TypeCode.Empty && dataTypeCode.Value != TypeCode.DBNull ? System.Type.GetType("System." + dataTypeCode.Value) : typeof(object);
+            }
+            set { type = value; }
+        }
 
         public bool MultipleValues { get; set; }
 
@@ -111,7 +125,7 @@ namespace Janus.Windows.GridEX
         /// <summary>The type code of the column's data type (Object when none is known).</summary>
         public TypeCode DataTypeCode
         {
-            get { return dataTypeCode ?? (Type == null ? TypeCode.Object : Type.GetTypeCode(Type)); }
+            get { return dataTypeCode ?? Type.GetTypeCode(Type); }
             set { dataTypeCode = value; }
         }
         private TypeCode? dataTypeCode;
