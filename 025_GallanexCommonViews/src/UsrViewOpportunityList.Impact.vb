@@ -20,7 +20,7 @@ Partial Public Class UsrViewOpportunityList
         oDSTasksDates = New Rules : oDSTasksAvailUsers = New Rules : oDSTasksOptions = New Rules
         oDSTasksColorsRules = New Rules : oDSOpportunityID = New Rules
         InitializeComponent()
-        If HostApplication Is Nothing Then Return
+        If HostFramework Is Nothing Then Return
         ' As the task list's constructor: the preferences, the grid in the list's panel, the process tree in
         ' the process panel; the selectors bind at the first refresh.
         LoadPreferences()

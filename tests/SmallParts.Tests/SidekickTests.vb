@@ -74,6 +74,39 @@ Public Class SidekickTests
         File.Delete(Data)
     End Sub
 
+    ''' <summary>The navigator's Opportunities button shows the opportunity list, listing the sample's opportunities.</summary>
+    <Fact>
+    Public Sub TheOpportunitiesViewListsTheSampleOpportunities()
+        Dim Data As String = Host.SampleCopy()
+        Dim Prefs As Preferences_StandAlone = Preferences()
+        Prefs.SetValue("AutoLogon", "")
+        Prefs.SetValue("LastPadFile", Data)
+        Prefs.SetValue("StartupViewName", "Contacts")
+        Dim Steps As Timer = Host.OnWindows("frmLogin", CType(Sub(F As Form)
+                                                                 CType(F, Gallanex.Sidekick.frmLogin).UserName = "Alex Reed"
+                                                                 CType(Host.Find(F, "btnOK"), Button).PerformClick()
+                                                             End Sub, Action(Of Form)))
+        Dim Main As New Gallanex.Sidekick.frmSidekick
+        Main.Show()
+        Host.Pump(4000)
+        Steps.Stop()
+
+        Dim Names As String()
+        ' (while the list can't build its colour rules, it says so in a message box for each)
+        Dim Boxes As Timer = Host.OnWindows("MessageBox", DialogResult.OK, "MessageBox", DialogResult.OK)
+        Try
+            AllControls(Host.Find(Main, "uipNavigator")).OfType(Of Button)().First(Function(B) B.Text = "Opportunities").PerformClick()
+            Host.Pump(1000)
+            Dim Grid As Object = Host.Find(Host.Find(Main, "UsrViewOpportunityList"), "GridEX_Opps")
+            Names = CType(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("OPPORTUNITY Name"))).OrderBy(Function(N) N).ToArray()
+        Finally
+            Boxes.Stop()
+            Main.Close()
+            File.Delete(Data)
+        End Try
+        Assert.Equal({"Kitchen fit-out", "Tool supply 2025"}, Names)
+    End Sub
+
     Private Shared Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(AllControls(C)))
     End Function
