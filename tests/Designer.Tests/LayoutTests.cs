@@ -9,6 +9,9 @@ using Gallanex.UI.Designer.Host;
 using Gallanex.UI.Designer.Loader;
 using Xunit;
 
+// The designer tests drive WinForms windows, which must not run on two threads at once.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Designer.Tests
 {
     /// <summary>A record form's layout: designed on the designer's surface, saved to its layout file, then
@@ -45,6 +48,9 @@ namespace Designer.Tests
                     Assert.Equal("Springfield", live.Text);
                     Assert.Equal(new Point(40, 25), live.Location);
                 }
+                // The designer's views are torn down here, on the thread that made them, not by the finalizer.
+                reopened.Dispose();
+                host.Dispose();
             }
             finally
             {
