@@ -74,7 +74,10 @@ Public Class SidekickTests
         File.Delete(Data)
     End Sub
 
-    ''' <summary>The navigator's Opportunities button shows the opportunity list, listing the sample's opportunities.</summary>
+    ''' <summary>
+    ''' The navigator's Opportunities button shows the opportunity list, listing the sample's opportunities; a user sees
+    ''' each of its rows (no panel of the list covers them: its panels dock as their designer's panel info says).
+    ''' </summary>
     <Fact>
     Public Sub TheOpportunitiesViewListsTheSampleOpportunities()
         Dim Data As String = Host.SampleCopy()
@@ -99,6 +102,12 @@ Public Class SidekickTests
             Host.Pump(1000)
             Dim Grid As Object = Host.Find(Host.Find(Main, "UsrViewOpportunityList"), "GridEX_Opps")
             Names = CType(Grid.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("OPPORTUNITY Name"))).OrderBy(Function(N) N).ToArray()
+            Dim Rows As DataGridView = CType(Grid, DataGridView)
+            For Each Row As DataGridViewRow In Rows.Rows
+                Dim Cell As Rectangle = Rows.GetRowDisplayRectangle(Row.Index, True)
+                Dim Seen As Control = ShownAt(Main, Rows.PointToScreen(New Point(Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2)))
+                Assert.True(Not Cell.IsEmpty AndAlso (Seen Is Rows OrElse Rows.Contains(Seen)), Seen.Name)
+            Next
         Finally
             Boxes.Stop()
             Main.Close()
@@ -106,6 +115,17 @@ Public Class SidekickTests
         End Try
         Assert.Equal({"Kitchen fit-out", "Tool supply 2025"}, Names)
     End Sub
+
+    ''' <summary>The control a user sees at a point of the screen inside the window: the topmost shown one there.</summary>
+    Private Shared Function ShownAt(ByVal Window As Control, ByVal Point As Point) As Control
+        Dim Seen As Control = Window
+        Dim Child As Control = Window.GetChildAtPoint(Window.PointToClient(Point), GetChildAtPointSkip.Invisible)
+        While Child IsNot Nothing
+            Seen = Child
+            Child = Seen.GetChildAtPoint(Seen.PointToClient(Point), GetChildAtPointSkip.Invisible)
+        End While
+        Return Seen
+    End Function
 
     Private Shared Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(AllControls(C)))

@@ -28,15 +28,21 @@ namespace Janus.Windows.UI.Dock
             set
             {
                 dockStyle = value;
-                switch (value)
-                {
-                    case PanelDockStyle.Left: Dock = System.Windows.Forms.DockStyle.Left; break;
-                    case PanelDockStyle.Right: Dock = System.Windows.Forms.DockStyle.Right; break;
-                    case PanelDockStyle.Top: Dock = System.Windows.Forms.DockStyle.Top; break;
-                    case PanelDockStyle.Bottom: Dock = System.Windows.Forms.DockStyle.Bottom; break;
-                    case PanelDockStyle.Fill: Dock = System.Windows.Forms.DockStyle.Fill; break;
-                    default: Dock = System.Windows.Forms.DockStyle.None; break;
-                }
+                Dock = DockOf(value);
+            }
+        }
+
+        /// <summary>The WinForms dock of a Janus dock style (a floating panel docks nowhere).</summary>
+        internal static System.Windows.Forms.DockStyle DockOf(PanelDockStyle value)
+        {
+            switch (value)
+            {
+                case PanelDockStyle.Left: return System.Windows.Forms.DockStyle.Left;
+                case PanelDockStyle.Right: return System.Windows.Forms.DockStyle.Right;
+                case PanelDockStyle.Top: return System.Windows.Forms.DockStyle.Top;
+                case PanelDockStyle.Bottom: return System.Windows.Forms.DockStyle.Bottom;
+                case PanelDockStyle.Fill: return System.Windows.Forms.DockStyle.Fill;
+                default: return System.Windows.Forms.DockStyle.None;
             }
         }
 

@@ -3,23 +3,25 @@ namespace Janus.Windows.UI.Dock
 {
     public class UIPanelManager : System.ComponentModel.Component, System.ComponentModel.ISupportInitialize
     {
-        /// <summary>The designer brackets its settings with these; when they end, the manager docks its navigator groups.</summary>
-        public void BeginInit() { }
-        public void EndInit() { DockPanels(); }
+        private bool initializing;
+
+        /// <summary>The designer brackets its settings with these; when they end, the manager docks its panels.</summary>
+        public void BeginInit() { initializing = true; }
+        public void EndInit() { initializing = false; DockPanels(); }
 
         /// <summary>
-        /// Docks each top-level group in the Outlook-navigator style as the designer's panel info says: its side
-        /// of the container, its width (left, right) or height (top, bottom), and whether it shows (never while
-        /// Closed); the group then lays out its panels. Other panels keep the place the designer gives them:
-        /// docked by their info, the calendar's schedule left its view (its info's sides disagree with the
-        /// designer's placement there).
+        /// Docks each top-level panel (or group) as the designer's panel info says: its side of the container,
+        /// its width (left, right) or height (top, bottom), and whether it shows (never while Closed); a group then
+        /// lays out its panels. The panels dock inside the container's other docked controls, in the manager's
+        /// order (the first outermost), and the container's filling controls get what is left. Panels with no
+        /// docking info (floating) keep the place the designer gives them.
         /// </summary>
         private void DockPanels()
         {
             foreach (UIPanelBase panel in panels)
             {
                 object[] info;
-                if (!panelInfo.TryGetValue(panel.Id, out info) || System.Array.IndexOf(info, PanelGroupStyle.OutlookNavigator) < 0)
+                if (!panelInfo.TryGetValue(panel.Id, out info))
                     continue;
                 int side = System.Array.FindIndex(info, o => o is PanelDockStyle);
                 int size = System.Array.FindIndex(info, o => o is System.Drawing.Size);
@@ -33,26 +35,51 @@ namespace Janus.Windows.UI.Dock
                     else if (dockStyle == PanelDockStyle.Top || dockStyle == PanelDockStyle.Bottom)
                         panel.Height = extent.Height;
                     panel.Visible = (bool)info[info.Length - 1] && !panel.Closed;
-                    KeepBehindFill(panel);
+                    if (panel.Parent != null && dockStyle != PanelDockStyle.Fill)
+                        panel.Parent.Controls.SetChildIndex(panel, 0);
+                    if (!docked.Contains(panel))
+                        docked.Add(panel);
                 }
                 UIPanelGroup group = panel as UIPanelGroup;
                 if (group != null)
                     group.ArrangeNavigator();
             }
+            if (ContainerControl == null)
+                return;
+            foreach (System.Windows.Forms.Control control in new System.Collections.ArrayList(ContainerControl.Controls))
+                if (control.Dock == System.Windows.Forms.DockStyle.Fill && (!(control is UIPanelBase) || ((UIPanelBase)control).DockStyle == PanelDockStyle.Fill))
+                    ContainerControl.Controls.SetChildIndex(control, 0);
+            ContainerControl.PerformLayout();
         }
 
-        /// <summary>A docked panel takes its edge before the container's filling controls, which get what is left.</summary>
-        private static void KeepBehindFill(UIPanelBase panel)
+        /// <summary>The panels the manager docks.</summary>
+        private readonly System.Collections.Generic.List<UIPanelBase> docked = new System.Collections.Generic.List<UIPanelBase>();
+
+        /// <summary>
+        /// Where no control of the container fills it, its innermost shown docked panel (the last docked) fills the
+        /// space the others leave; each layout of the container (a panel closed, shown or docked elsewhere) settles it again.
+        /// </summary>
+        private void ContainerLayout(object sender, System.Windows.Forms.LayoutEventArgs e)
         {
-            System.Windows.Forms.Control container = panel.Parent;
-            if (container == null || panel.Dock == System.Windows.Forms.DockStyle.Fill)
-                return;
-            int fill = -1;
+            System.Windows.Forms.Control container = (System.Windows.Forms.Control)sender;
+            UIPanelBase innermost = null;
+            bool filled = false;
             foreach (System.Windows.Forms.Control control in container.Controls)
-                if (control != panel && control.Dock == System.Windows.Forms.DockStyle.Fill)
-                    fill = System.Math.Max(fill, container.Controls.GetChildIndex(control));
-            if (fill > container.Controls.GetChildIndex(panel))
-                container.Controls.SetChildIndex(panel, fill);
+            {
+                UIPanelBase panel = control as UIPanelBase;
+                if (panel == null || !docked.Contains(panel))
+                    filled |= control.Dock == System.Windows.Forms.DockStyle.Fill;
+                else if (panel.DockStyle == PanelDockStyle.Fill)
+                    filled = true;
+                else if (innermost == null && panel.Shown)
+                    innermost = panel;
+            }
+            foreach (UIPanelBase panel in docked)
+            {
+                System.Windows.Forms.DockStyle dock = panel == innermost && !filled ? System.Windows.Forms.DockStyle.Fill : UIPanelBase.DockOf(panel.DockStyle);
+                if (panel.Parent == container && panel.Dock != dock)
+                    panel.Dock = dock;
+            }
         }
 
         public event System.EventHandler<Janus.Windows.UI.Dock.PanelActionEventArgs> PanelDockStateChanged;
@@ -105,8 +132,21 @@ namespace Janus.Windows.UI.Dock
             UIPanelLayoutFile.Load(panels, stream);
         }
 
-        /// <summary>The control the panels dock on.</summary>
-        public System.Windows.Forms.Control ContainerControl { get; set; }
+        private System.Windows.Forms.Control containerControl;
+
+        /// <summary>The control the panels dock on; its layouts settle which panel fills it.</summary>
+        public System.Windows.Forms.Control ContainerControl
+        {
+            get { return containerControl; }
+            set
+            {
+                if (containerControl != null)
+                    containerControl.Layout -= ContainerLayout;
+                containerControl = value;
+                if (value != null)
+                    value.Layout += ContainerLayout;
+            }
+        }
 
         /// <summary>Starts dragging a panel unless a PanelStartDrag handler cancels.</summary>
         public bool StartDrag(UIPanelBase panel)
@@ -149,7 +189,8 @@ namespace Janus.Windows.UI.Dock
 
         // The designer's record of where each panel (by Id) docks or floats; kept for the panels as given.
         public void BeginPanelInfo() { panelInfo.Clear(); }
-        public void EndPanelInfo() { }
+        /// <summary>Without BeginInit/EndInit around them (as some designers write it), the panels dock as the info ends.</summary>
+        public void EndPanelInfo() { if (!initializing) DockPanels(); }
         public void AddDockPanelInfo(System.Guid id, PanelGroupStyle groupStyle, PanelDockStyle dockStyle, bool autoHide, System.Drawing.Size size, bool visible) { panelInfo[id] = new object[] { groupStyle, dockStyle, autoHide, size, visible }; }
         public void AddDockPanelInfo(System.Guid id, System.Guid groupId, int size, bool visible) { panelInfo[id] = new object[] { groupId, size, visible }; }
         public void AddDockPanelInfo(System.Guid id, System.Guid groupId, PanelGroupStyle groupStyle, bool autoHide, int size, bool visible) { panelInfo[id] = new object[] { groupId, groupStyle, autoHide, size, visible }; }
