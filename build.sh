@@ -12,8 +12,9 @@ dotnet msbuild build.proj -t:Restore -v:q -nologo
 dotnet msbuild build.proj -v:m -nologo -m:1 "$@"
 status=0
 log=$(mktemp)
+# A test project that hangs fails after 25 minutes instead of holding up the whole run.
 for proj in tests/*/*.??proj; do
-  xvfb-run -a dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$log" || status=1
+  timeout 1500 xvfb-run -a dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$log" || status=1
 done
 # One closing line over all test projects.
 awk -F'[:,]' '/(Passed|Failed)! +- Failed:/ { f += $2; p += $4 } END { printf "%d passed, %d failed\n", p, f }' "$log"

@@ -85,20 +85,28 @@ Public Class ImpactReportDesignerTests
     ''' <summary>
     ''' The designer shows its "Opening report." window on a thread of its own while it opens a report, and aborts that
     ''' thread after; under Mono the abort can miss the window's message loop, whose thread then keeps the test host from
-    ''' ending. A window left open is closed on its own thread.
+    ''' ending. From the first call on, a background watcher closes such a window on its own thread whenever it shows,
+    ''' however late that is.
     ''' </summary>
     Friend Shared Sub CloseOpeningReportWindows()
-        Dim Until As Date = Now.AddSeconds(3)
-        Do
-            For Each Window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) TypeOf F Is Gallanex.Common.Utilities.frmProgressBar).ToList()
-                Try
-                    Window.BeginInvoke(New MethodInvoker(AddressOf Window.Close))
-                Catch ex As Exception
-                End Try
-            Next
-            Threading.Thread.Sleep(100)
-        Loop While Now < Until
+        SyncLock GetType(ImpactReportDesignerTests)
+            If Watcher IsNot Nothing Then Return
+            Watcher = New Threading.Thread(Sub()
+                                               Do
+                                                   Try
+                                                       For Each Window As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) TypeOf F Is Gallanex.Common.Utilities.frmProgressBar).ToList()
+                                                           Window.BeginInvoke(New MethodInvoker(AddressOf Window.Close))
+                                                       Next
+                                                   Catch ex As Exception
+                                                   End Try
+                                                   Threading.Thread.Sleep(100)
+                                               Loop
+                                           End Sub) With {.IsBackground = True}
+            Watcher.Start()
+        End SyncLock
     End Sub
+
+    Private Shared Watcher As Threading.Thread
 
     Private Shared Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, value)

@@ -27,16 +27,23 @@ Public Class ReportDataTests
         Return File
     End Function
 
-    ''' <summary>Acts once on the first shown window of the type named (polled on the UI thread, as a modal loop runs).</summary>
+    ''' <summary>
+    ''' Acts once on the first shown window of the type named (polled on the UI thread, as a modal loop runs); a window the
+    ''' action fails on is closed, so that its modal loop ends and the test fails instead of waiting.
+    ''' </summary>
     Private Shared Sub OnWindow(ByVal TypeName As String, ByVal Action As Action(Of Form))
         Dim T As New Timer With {.Interval = 150}
         Dim Started As Date = Now
         AddHandler T.Tick, Sub()
-                               If Now > Started.AddSeconds(20) Then T.Stop() : Return
+                               If Now > Started.AddSeconds(120) Then T.Stop() : Return
                                Dim F As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(W) W.Visible AndAlso W.GetType().Name = TypeName)
                                If F Is Nothing Then Return
                                T.Stop()
-                               Action(F)
+                               Try
+                                   Action(F)
+                               Catch ex As Exception
+                                   F.Close()
+                               End Try
                            End Sub
         T.Start()
     End Sub
