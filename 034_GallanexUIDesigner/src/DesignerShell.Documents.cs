@@ -76,6 +76,7 @@ namespace Gallanex.UI.Designer
             host.Dock = DockStyle.Fill;
             tabControl2.TabPages.Add(tabPage);
             tabControl2.SelectedIndex = tabControl2.TabPages.Count - 1;
+            PropertiesQuick1.SetHostFramework(host, HostFramework, Entityname);
             _hostSurfaceManager.ActiveDesignSurface = host.HostSurface;
             PointToolboxesAt(host.DesignerHost);
             this.OutputWindow.RichTextBox.Text = "Opened: " + tabPage.Text + "\n" + this.OutputWindow.RichTextBox.Text;

@@ -62,6 +62,9 @@ namespace Designer.Tests
                         Assert.Equal(city.Properties["ACTField"], TypeDescriptor.GetProperties(control)["ACTField"].GetValue(control));
                         Assert.Equal("CONTACT", TypeDescriptor.GetProperties(control)["EntityName"].GetValue(control));
                         Assert.Empty(opened);
+                        // The quick-properties panel shows the control's field in its field list.
+                        QuickProperties quick = (QuickProperties)typeof(DesignerShell).GetField("PropertiesQuick1", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(shell);
+                        Assert.Equal("City", ((ComboBox)typeof(QuickProperties).GetField("cboFields", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(quick)).SelectedItem);
                     }
                 }
             }
