@@ -138,6 +138,27 @@ Public Class GenericViewTests
         Assert.Equal({Text, Window}, Opened)
     End Sub
 
+    ''' <summary>
+    ''' The history window as Modify on the Histories list opens it, on a history of a type the program records itself
+    ''' (an e-mail, no row of the history types): it shows the history's regarding, and its type as the only result.
+    ''' </summary>
+    <Fact>
+    Public Sub HistoryWindowShowsAHistoryOfASystemType()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Fw As Act.Framework.ActFramework = App.ActFramework
+            Dim History As Act.Framework.Histories.History = Fw.Histories.CreateHistory(Fw.Contacts.GetMyRecord(), Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.EMail), False, Now, Now, "Price list sent", "")
+            History.Update()
+            Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\", Fw.SupplementalFileManager.Workgroup.Path.ToString)
+            Using Window As New frmRecordHistory(App, Fw, Preferences, History)
+                Assert.Equal("Price list sent", Window.Controls.Find("cboRegarding", True)(0).Text)
+                Assert.Equal("EMail", Window.Controls.Find("cboResults", True)(0).Text)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
     ''' <summary>The view's rows (the column given), then what Modify on the first row opened (a window's type or the host's record).</summary>
     Private Shared Function ListAndModify(ByVal Table As Gallanex.Common.Classes.ACTData.ACTTableName, ByVal Name As String, ByVal Column As String, ByVal ViewMode As GallanexEnumorators.EntityViewMode,
                                           ByVal TabMode As GallanexEnumorators.EntityTabMode, ByVal Host As GallanexEnumorators.HostApplicationType, ByVal Current As Func(Of Act.UI.ActApplication, String)) As String()

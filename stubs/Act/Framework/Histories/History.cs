@@ -55,7 +55,8 @@ namespace Act.Framework.Histories
             set { Record.Set("ManageUserID", value); }
         }
 
-        /// <summary>The history's type (a row of the HistoryType table); setting it stores its number.</summary>
+        /// <summary>The history's type (a row of the HistoryType table; for a number not above 0 the system type it stands
+        /// for, as new HistoryType(SystemHistoryType) makes it); setting it stores its number.</summary>
         public HistoryType HistoryType
         {
             get
@@ -65,7 +66,7 @@ namespace Act.Framework.Histories
                     foreach (System.Data.DataRow r in types.Rows)
                         if (r.RowState != System.Data.DataRowState.Deleted && System.Convert.ToInt32(r["ID"]) == HistoryTypeID)
                             return new HistoryType(HistoryTypeID, r["Name"] as string, r["ActivityTypeName"] as string);
-                return null;
+                return HistoryTypeID <= 0 ? new HistoryType((SystemHistoryType)(-HistoryTypeID)) : null;
             }
             set { Record.Set("HistoryTypeID", value == null ? 0 : value.ID); }
         }
