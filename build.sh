@@ -12,10 +12,14 @@ dotnet msbuild build.proj -t:Restore -v:q -nologo
 dotnet msbuild build.proj -v:m -nologo -m:1 "$@"
 status=0
 log=$(mktemp)
-# A test project that hangs fails after 25 minutes instead of holding up the whole run.
-for proj in tests/*/*.??proj; do
-  timeout 1500 xvfb-run -a dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$log" || status=1
-done
+# One X server for all test projects (one started for each could take the display number of the last one while
+# that was still closing, and the tests found no display). A test project that hangs fails after 25 minutes instead
+# of holding up the whole run.
+xvfb-run -a bash -c 'set -o pipefail; status=0
+  for proj in tests/*/*.??proj; do
+    timeout 1500 dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$0" || status=1
+  done
+  exit $status' "$log" || status=1
 # One closing line over all test projects.
 awk -F'[:,]' '/(Passed|Failed)! +- Failed:/ { f += $2; p += $4 } END { printf "%d passed, %d failed\n", p, f }' "$log"
 rm -f "$log"

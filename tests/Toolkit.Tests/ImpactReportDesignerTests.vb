@@ -15,6 +15,7 @@ Public Class ImpactReportDesignerTests
     ''' </summary>
     <Fact>
     Public Sub ListedReportOpensInTheDesignerOnDoubleClick()
+        WatchOpeningReportWindows()
         Dim folder As String = NewFolder()
         Dim path As String = IO.Path.Combine(folder, "Contacts.repx")
         Report.CreateReport("", ReportType.Table, "CONTACT", "SELECT CONTACT.CONTACT FROM [CONTACT]", "Sample", path, "All contacts", "Alex Reed", Data.SecurityRoles.AllUsers, "Sales", True)
@@ -39,7 +40,6 @@ Public Class ImpactReportDesignerTests
             Assert.True(designer.Visible)
             designer.Dispose()
         End Using
-        CloseOpeningReportWindows()
         Directory.Delete(folder, True)
     End Sub
 
@@ -84,13 +84,17 @@ Public Class ImpactReportDesignerTests
 
     ''' <summary>
     ''' The designer shows its "Opening report." window on a thread of its own while it opens a report, and aborts that
-    ''' thread after; under Mono the abort can miss the window's message loop, whose thread then keeps the test host from
-    ''' ending. From the first call on, a background watcher closes such a window on its own thread whenever it shows,
-    ''' however late that is.
+    ''' thread after. Under Mono the abort can miss the window's message loop, whose thread then keeps the test host from
+    ''' ending; or it lands in the window's paint, where Mono hands it to Application.OnThreadException, which in a host
+    ''' that isn't interactive exits the application: that thread disposes every open form while the test's thread
+    ''' disposes one, and each waits for the other. Called before a test opens a report: from then on a background watcher
+    ''' closes such a window on its own thread whenever it shows, however late that is, and a window's exception is
+    ''' written out (as Mono does) without the exit.
     ''' </summary>
-    Friend Shared Sub CloseOpeningReportWindows()
+    Friend Shared Sub WatchOpeningReportWindows()
         SyncLock GetType(ImpactReportDesignerTests)
             If Watcher IsNot Nothing Then Return
+            AddHandler Application.ThreadException, Sub(Sender, E) Console.WriteLine(E.Exception)
             Watcher = New Threading.Thread(Sub()
                                                Do
                                                    Try

@@ -130,6 +130,7 @@ Public Class ReportDataTests
     ''' </summary>
     <Fact>
     Public Sub WizardReportOpensWithItsFieldsAndRunsOnTheContacts()
+        ImpactReportDesignerTests.WatchOpeningReportWindows()
         Dim Framework As Act.Framework.ActFramework = LogOn()
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "rw-" & Guid.NewGuid().ToString("N"))
         Dim DataFile As String = Path.Combine(Folder, "sample.xml")
@@ -168,7 +169,6 @@ Public Class ReportDataTests
             Dim Bound As String() = Opened.Bands(DevExpress.XtraReports.UI.BandKind.Detail).Controls.Cast(Of DevExpress.XtraReports.UI.XRControl).Select(Function(C) C.DataBindings("Text").DataMember).ToArray()
             Assert.Equal({"CONTACT.FULLNAME", "CONTACT.BUSINESS_CITY"}, Bound)
             Open.Dispose()
-            ImpactReportDesignerTests.CloseOpeningReportWindows()
 
             Dim Preview As String = Path.Combine(Folder, "preview.csv")
             OnWindow("frmRun", Sub(F)

@@ -13,6 +13,7 @@ Public Class ReportDesignerStartTests
     ''' </summary>
     <Fact>
     Public Sub StartedOnAReportItOpensTheReportOnTheConnectionGiven()
+        ImpactReportDesignerTests.WatchOpeningReportWindows()
         Dim DataFile As String = Path.Combine(Path.GetTempPath(), "rds-" & Guid.NewGuid().ToString("N"), "sample.xml")
         Directory.CreateDirectory(Path.GetDirectoryName(DataFile))
         File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportDesignerStartTests).Assembly.Location), "sample.xml"), DataFile)
@@ -35,7 +36,6 @@ Public Class ReportDesignerStartTests
             Assert.True(Open.Visible)
             Open.Dispose()
         End Using
-        ImpactReportDesignerTests.CloseOpeningReportWindows()
         Directory.Delete(Path.GetDirectoryName(DataFile), True)
     End Sub
 
