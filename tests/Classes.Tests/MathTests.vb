@@ -69,7 +69,15 @@ Public Class MathHand
                 End If
                 If Not Started AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.ActFramework IsNot Nothing AndAlso App.ActFramework.CurrentUser IsNot Nothing Then
                     Started = True
-                    App.BeginInvoke(New Action(Sub() Result = Evaluate(App, Formula)))
+                    App.BeginInvoke(New Action(Sub()
+                                                   ' A plug-in's view handler pumps messages (DoEvents) while the host still logs on: the
+                                                   ' formula waits until the logon has returned, or the host would close in the middle of it.
+                                                   If New Diagnostics.StackTrace().GetFrames().Any(Function(Frame) Frame.GetMethod().Name = "Logon") Then
+                                                       Started = False
+                                                   Else
+                                                       Result = Evaluate(App, Formula)
+                                                   End If
+                                               End Sub))
                 End If
             Catch ex As InvalidOperationException
                 ' the forms changed while they were read: the next round reads them again
