@@ -148,7 +148,6 @@ Public Class GenericViewTests
         Try
             Dim Fw As Act.Framework.ActFramework = App.ActFramework
             Dim History As Act.Framework.Histories.History = Fw.Histories.CreateHistory(Fw.Contacts.GetMyRecord(), Guid.Empty, New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.EMail), False, Now, Now, "Price list sent", "")
-            History.Update()
             Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\", Fw.SupplementalFileManager.Workgroup.Path.ToString)
             Using Window As New frmRecordHistory(App, Fw, Preferences, History)
                 Assert.Equal("Price list sent", Window.Controls.Find("cboRegarding", True)(0).Text)
