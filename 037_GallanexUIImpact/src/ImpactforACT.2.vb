@@ -280,6 +280,7 @@ Partial Public Class ImpactforACT
             oScheduleMode = Views.UsrViewCalendar.ScheduleMode.WorkWeek
         End Select
         UsrViewCalendar = New Views.UsrViewCalendar(HostApplication, HostFramework, GallanexEnumorators.EntityViewMode.ViewOnly, GallanexEnumorators.EntityTabMode.Linked, oScheduleMode)
+        UsrViewCalendar.HostApplicationAfterLogon()
         ' The handler is attached only to a newly built view, so each instance gets one
         ' subscription.
         AddHandler UsrViewCalendar.MasterSwitchChanged, AddressOf MasterSwitchChanged

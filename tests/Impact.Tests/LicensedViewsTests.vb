@@ -9,8 +9,8 @@ Imports Xunit
 Public Class LicensedViewsTests
 
     ''' <summary>The views, windows and activities the hand noted.</summary>
-    Private Shared Function Run(ByVal Mode As String, ByVal Job As String) As String()()
-        Return DomainHand.Run(Of LicensedHand, String()())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Mode, Job), Function(Hand) {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray(), Hand.Listed.ToArray()})
+    Private Shared Function Run(ByVal Mode As String, ByVal Job As String, Optional ByVal Data As String = Nothing) As String()()
+        Return DomainHand.Run(Of LicensedHand, String()())(If(Data, Host.SampleCopy()), Sub(Hand) Hand.Arm(Mode, Job), Function(Hand) {Hand.Shown.ToArray(), Hand.Windows.ToArray(), Hand.Scheduled.ToArray(), Hand.Listed.ToArray()})
     End Function
 
     ''' <summary>
@@ -30,6 +30,28 @@ Public Class LicensedViewsTests
         Assert.Equal({"Call", "Meeting", "To-do"}, Noted(2))
         ' the lists' rows, read by SQL through ACT!'s OLE DB provider from the sample database; the group list names its groups
         Assert.Equal({"ContactList:5", "CompanyList:2", "GroupList:2", "GroupList Name:Customers,Staff"}, Noted(3))
+    End Sub
+
+    ''' <summary>
+    ''' In the Demo mode, with the calendar view switched on, on a data file with a call of Alex Reed's today: the calendar
+    ''' the plug-in makes shows the call on today's day view, its Types, Priority, Scheduled For and Resources panels get
+    ''' their rows, and its date navigator shows the current month.
+    ''' </summary>
+    <Fact>
+    Public Sub CalendarShowsTodaysCallAndFilterRows()
+        Dim Data As String = Host.SampleCopy()
+        Dim File As XElement = XElement.Load(Data)
+        Dim Added As XElement = New XElement(File.Elements("Activity").First())
+        Added.Element("ID").Value = Guid.NewGuid().ToString()
+        Added.Element("StartTime").Value = Date.Today.AddHours(9).ToString("s")
+        Added.Element("EndTime").Value = Date.Today.AddHours(9.5).ToString("s")
+        Added.Element("Regarding").Value = "Call about samples today"
+        Added.Element("IsAlarmed").Value = "false"
+        File.Elements("Activity").Last().AddAfterSelf(Added, New XElement("Resource", New XElement("ID", Guid.NewGuid()), New XElement("Name", "Meeting room")))
+        File.Save(Data)
+        Dim Noted As String()() = Run("Demo", "calendar", Data)
+        Assert.Equal({"09:00-09:30 Call about samples today"}, Noted(2))
+        Assert.Equal({"GridEX_Types:3", "GridEX_Priorities:3", "GridEx_Users:3", "GridEX_Resources:1", Date.Today.ToString("yyyy-MM")}, Noted(3))
     End Sub
 
     ''' <summary>
@@ -154,6 +176,18 @@ Public Class LicensedHand
                     Scheduled.AddRange(Activities().Where(Function(A) Not Before.Contains(A.ActivityId)).Select(Function(A) A.Type.Name))
                     Before = Activities().Select(Function(A) A.ActivityId).ToList()
                 Next
+            ElseIf Job = "calendar" Then
+                Invoke("AddhandlersToolkit")
+                Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Act.UI.ICalendarView")
+                App.UIActivityManager.ShowCalendarDay("")
+                Host.Pump(300)
+                Dim Calendar As Control = Host.Find(App, "UsrViewCalendar")
+                Dim Schedule As Janus.Windows.Schedule.Schedule = CType(Host.Find(Calendar, "Schedule1"), Janus.Windows.Schedule.Schedule)
+                Scheduled.AddRange(Schedule.GetAppointmentsFromDate(Schedule.Date).Select(Function(A) A.StartTime.ToString("HH:mm") & "-" & A.EndTime.ToString("HH:mm") & " " & A.Text))
+                For Each Grid As String In {"GridEX_Types", "GridEX_Priorities", "GridEx_Users", "GridEX_Resources"}
+                    Listed.Add(Grid & ":" & CType(Host.Find(Calendar, Grid), Janus.Windows.GridEX.GridEX).RowCount)
+                Next
+                Listed.Add(CType(Host.Find(Calendar, "calendar1"), MonthCalendar).GetDisplayRange(True).Start.ToString("yyyy-MM"))
             ElseIf Job = "custom" Then
                 Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Act.Framework.CustomEntities.ParentEntity.Contact, True, "Customer projects", Nothing)
                 Invoke("PreferencesSaved")

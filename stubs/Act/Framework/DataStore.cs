@@ -38,6 +38,7 @@ namespace Act.Framework
                      "AttachmentFile", "AttachmentName");
             AddTable("ActivityType", "Name");
             AddTable("Priority", "Name");
+            AddTable("Resource", "Name");
             AddTable("Field", "Table", "Column", "DisplayName", "Alias", "DataType", "PickList");
             // The preferences PreferenceSet reads (a row without a user holds everyone's value).
             AddTable("Preference", "Key", "Value", "User");

@@ -20,13 +20,43 @@ namespace Janus.Windows.Schedule
         /// <summary>How the first week of the year is counted for the week numbers.</summary>
         public System.Globalization.CalendarWeekRule WeekRule { get; set; } = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.CalendarWeekRule;
 
-        /// <summary>The schedule the calendar drives: a date chosen here becomes the date it shows.</summary>
-        public Schedule Schedule { get; set; }
+        private Schedule schedule;
+        private bool following;
+
+        /// <summary>The schedule the calendar drives: a date chosen here becomes the date it shows, and the calendar
+        /// follows the dates the schedule shows (selected, their month shown; in the month view, that month's days).</summary>
+        public Schedule Schedule
+        {
+            get { return schedule; }
+            set
+            {
+                if (schedule != null) schedule.DatesChanged -= ScheduleDatesChanged;
+                schedule = value;
+                if (schedule == null) return;
+                schedule.DatesChanged += ScheduleDatesChanged;
+                ScheduleDatesChanged(schedule, System.EventArgs.Empty);
+            }
+        }
+
+        private void ScheduleDatesChanged(object sender, System.EventArgs e)
+        {
+            if (schedule.Dates.Count == 0) return;
+            System.DateTime first = schedule.Dates[0], last = schedule.Dates[schedule.Dates.Count - 1];
+            if (schedule.View == ScheduleView.Month)
+            {
+                System.DateTime middle = schedule.Dates[schedule.Dates.Count / 2];
+                first = new System.DateTime(middle.Year, middle.Month, 1);
+                last = first.AddMonths(1).AddDays(-1);
+            }
+            following = true;
+            try { SelectedDates = new System.DateTime[] { first, last }; }
+            finally { following = false; }
+        }
 
         protected override void OnDateChanged(System.Windows.Forms.DateRangeEventArgs drevent)
         {
             base.OnDateChanged(drevent);
-            if (Schedule != null) Schedule.Date = drevent.Start;
+            if (schedule != null && !following) schedule.Date = drevent.Start;
         }
 
         /// <summary>The first month shown; setting it shows the month of the date.</summary>
