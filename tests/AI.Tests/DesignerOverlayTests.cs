@@ -29,7 +29,7 @@ namespace AI.Tests
             Directory.CreateDirectory(Path.GetDirectoryName(data));
             File.WriteAllText(data, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"))
                 .Replace("</ActDatabase>", "<Preference><Key>/CONTACT/DEFAULTLAYOUT</Key><Value>Contact.cly</Value></Preference></ActDatabase>"));
-            string layouts = Path.Combine(Path.GetDirectoryName(data), "sample-database files", "Workgroup", "Layouts");
+            string layouts = Path.Combine(Path.GetDirectoryName(data), "sample-database files", "Layouts");
             Directory.CreateDirectory(layouts);
             string aiLayout = Path.Combine(layouts, "Contact.cly.ai");
             var saved = new ButtonLayout();

@@ -17,7 +17,7 @@ Public Class ReportDesignerStartTests
         Dim DataFile As String = Path.Combine(Path.GetTempPath(), "rds-" & Guid.NewGuid().ToString("N"), "sample.xml")
         Directory.CreateDirectory(Path.GetDirectoryName(DataFile))
         File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportDesignerStartTests).Assembly.Location), "sample.xml"), DataFile)
-        Dim Folder As String = Path.Combine(Path.GetDirectoryName(DataFile), "sample-database files", "Workgroup", "Gallanex", "ReportsX")
+        Dim Folder As String = Path.Combine(Path.GetDirectoryName(DataFile), "sample-database files", "Gallanex", "ReportsX")
         Directory.CreateDirectory(Folder)
         Dim Repx As String = Path.Combine(Folder, "Contacts.repx")
         Report.CreateReport("", ReportType.Table, "CONTACT", "SELECT CONTACT.CONTACT FROM [CONTACT]", "sample", Repx, "All contacts", "Alex Reed", Data.SecurityRoles.AllUsers, "Sales", True)

@@ -1,9 +1,10 @@
 // Stand-in for Act.Framework.SupplementalFiles.SupplementalFileManager: the folders of files that go
-// with a database (a folder beside the data file).
+// with a database (its supplemental folder `<database>-database files` beside the data file).
 namespace Act.Framework.SupplementalFiles
 {
     public class SupplementalFileManager
     {
+        /// <summary>The workgroup's files: the database's supplemental folder itself (its Layouts, Queries, Gallanex ...).</summary>
         public SupplementalFileLocation Workgroup { get; private set; }
 
         /// <summary>The handler of a long task's progress notices (a backup's).</summary>
@@ -13,7 +14,7 @@ namespace Act.Framework.SupplementalFiles
         {
             string dir = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(databaseFile)),
                 System.IO.Path.GetFileNameWithoutExtension(databaseFile) + "-database files");
-            Workgroup = new SupplementalFileLocation(System.IO.Path.Combine(dir, "Workgroup"));
+            Workgroup = new SupplementalFileLocation(dir);
             Attachments = new SupplementalFileLocation(System.IO.Path.Combine(dir, "Attachments"));
         }
 
