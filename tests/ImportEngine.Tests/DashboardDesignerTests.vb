@@ -36,15 +36,19 @@ Public Class DashboardDesignerTests
     End Sub
 
     ''' <summary>
-    ''' An administrator designs a new contact chart: in its designer, Select All on the record managers' list and All
-    ''' Dates show the sample contacts in the chart; OK hands the settings to the dashboard, which shows those records,
-    ''' each with the create date its default series counts, also when it is made anew.
+    ''' An administrator places a contact chart on the host's dashboard view (Chart - Contacts, its toolbox name) and
+    ''' designs it: in its designer, Select All on the record managers' list and All Dates show the sample contacts in
+    ''' the chart; OK hands the settings to the dashboard, which shows those records, each with the create date its
+    ''' default series counts, also when it is made anew.
     ''' </summary>
     <Fact>
     Public Sub DesignedChartShowsTheSampleContacts()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartContact), Host.SampleCopy())
         Try
-            Dim Component As New DashboardChartContact
+            App.UIDashboardManager.ShowDashboardView()
+            Dim Toolbox As ComboBox = CType(Host.Find(App.CurrentView, "toolbox"), ComboBox)
+            Toolbox.SelectedItem = "Chart - Contacts"
+            Dim Component As DashboardChartContact = Toolbox.Parent.Controls.OfType(Of DashboardChartContact)().Single()
             Assert.Equal(5, Design(Component))
             Assert.Equal(5, Records(Chart(Component)))
             Assert.Equal(5, CType(Chart(Component).DataSource, DataTable).Select("[" & Chart(Component).Series(0).ArgumentDataMember & "] IS NOT NULL").Length)

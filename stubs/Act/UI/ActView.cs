@@ -1,6 +1,7 @@
 // Part of the ACT! stand-in (no ACT! type of this name; ActApplication.CurrentView is one): a view of the main window (contact detail,
 // lists, calendar, task list ...), known by the name of the ACT! view interface it stands for. Lists show
-// the records in a grid; the detail view edits the current record's fields (saved by its Update()).
+// the records in a grid; the detail view edits the current record's fields (saved by its Update()); the dashboard
+// view shows the dashboard component chosen from its toolbox (DashboardPanel).
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -22,6 +23,7 @@ namespace Act.UI
         private readonly List<Control> fieldControls = new List<Control>();
         private Panel fields;
         private DataGridView grid;
+        private DashboardPanel dashboard;
         private Label title;
 
         public CalendarViewMode ViewMode { get { return mode; } }
@@ -43,12 +45,13 @@ namespace Act.UI
             bool loggedOn = fw != null && fw.IsLoggedOn;
             Record detail = loggedOn ? DetailRecord(app.ApplicationState) : null;
             if (loggedOn && detail != null && fields != null) { title.Text = TitleText(); ShowFields(app, detail); return; }
+            if (loggedOn && detail == null && dashboard != null) { title.Text = TitleText(); return; }   // the component placed stays
             if (loggedOn && detail == null && grid != null) { title.Text = TitleText(); grid.DataSource = Rows(app, ViewName); return; }
             // The view's kind changed (or it is new): made anew, the plug-ins' controls kept behind it as they were.
             List<Control> foreign = new List<Control>();
             foreach (Control c in Controls) if (!own.Contains(c)) foreign.Add(c);
             foreach (Control c in own) { Controls.Remove(c); c.Dispose(); }
-            own.Clear(); fieldControls.Clear(); fields = null; grid = null;
+            own.Clear(); fieldControls.Clear(); fields = null; grid = null; dashboard = null;
             Build(app, loggedOn, detail);
             foreach (Control c in Controls) if (!foreign.Contains(c)) own.Add(c);
             foreach (Control c in foreign) c.SendToBack();
@@ -128,6 +131,11 @@ namespace Act.UI
                     fields.Height = 300;
                     Controls.Add(fields);
                 }
+            }
+            else if (viewName == "Act.UI.IDashboardView")
+            {
+                dashboard = new DashboardPanel(app);
+                Controls.Add(dashboard);
             }
             else
             {

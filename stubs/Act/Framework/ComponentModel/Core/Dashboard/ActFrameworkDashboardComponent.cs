@@ -11,6 +11,14 @@ namespace Act.Framework.ComponentModel.Core.Dashboard
         /// <summary>The framework the dashboard is connected to (null until it is).</summary>
         public Act.Framework.ActFramework Framework { get; set; }
 
+        /// <summary>The dashboard connected to the framework: Connected, then Display.</summary>
+        internal void Connect(Act.Framework.ActFramework framework)
+        {
+            Framework = framework;
+            OnConnected();
+            OnDisplay();
+        }
+
         protected virtual void OnConnected() { Connected?.Invoke(); }
         protected virtual void OnDisplay() { Display?.Invoke(); }
     }
