@@ -126,7 +126,9 @@ Public Class ReportDataTests
     ''' the database's name from its file, the reports folder in its supplemental files), makes a report with the wizard
     ''' its log-on offers on the empty reports folder (Contact, two of its fields): the .repx is written to the folder and
     ''' opens in the designer with those fields on it; Run on it previews the sample contacts. ACT! saved the database in
-    ''' between, which keeps its name.
+    ''' between, which keeps its name. The host logged on to the same file lists the report in its Reports view (the Impact
+    ''' plug-in's usrViewReports, made as its Reports view handler makes it behind its licence check): the workgroup's
+    ''' supplemental files are that database's supplemental folder.
     ''' </summary>
     <Fact>
     Public Sub WizardReportOpensWithItsFieldsAndRunsOnTheContacts()
@@ -180,6 +182,13 @@ Public Class ReportDataTests
             Item("mnu_runReport").PerformClick()
             Assert.Equal({"FULLNAME,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Sam Ortiz,Riverton", "Lee Carter,Riverton", "Pat Nguyen,Lakeside"}, IO.File.ReadAllLines(Preview))
         End Using
+        Dim App As New Act.UI.ActApplication
+        App.Logon(DataFile, "Alex Reed", "")
+        Using Reports As New Gallanex.Common.DocEngine.usrViewReports(Nothing, App.ActFramework, Nothing, Nothing, True, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Impact)
+            Dim Listed As Janus.Windows.GridEX.GridEX = CType(Find(Reports, "GridExReports"), Janus.Windows.GridEX.GridEX)
+            Assert.Equal({"Contact list"}, Enumerable.Range(0, Listed.RowCount).Select(Function(I) CStr(CType(Listed.GetRow(I).DataRow, DataRowView)("ReportName"))).ToArray())
+        End Using
+        App.Close()
         Directory.Delete(Folder, True)
     End Sub
 
