@@ -127,8 +127,8 @@ Public Class ReportDataTests
     ''' its log-on offers on the empty reports folder (Contact, two of its fields): the .repx is written to the folder and
     ''' opens in the designer with those fields on it; Run on it previews the sample contacts. ACT! saved the database in
     ''' between, which keeps its name. The host logged on to the same file lists the report in its Reports view (the Impact
-    ''' plug-in's usrViewReports, made as its Reports view handler makes it behind its licence check): the workgroup's
-    ''' supplemental files are that database's supplemental folder.
+    ''' plug-in's usrViewReports, made as its Reports view handler makes it behind its licence check), and its Run previews
+    ''' the sample contacts too: the workgroup's supplemental files are that database's supplemental folder.
     ''' </summary>
     <Fact>
     Public Sub WizardReportOpensWithItsFieldsAndRunsOnTheContacts()
@@ -187,6 +187,15 @@ Public Class ReportDataTests
         Using Reports As New Gallanex.Common.DocEngine.usrViewReports(Nothing, App.ActFramework, Nothing, Nothing, True, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Impact)
             Dim Listed As Janus.Windows.GridEX.GridEX = CType(Find(Reports, "GridExReports"), Janus.Windows.GridEX.GridEX)
             Assert.Equal({"Contact list"}, Enumerable.Range(0, Listed.RowCount).Select(Function(I) CStr(CType(Listed.GetRow(I).DataRow, DataRowView)("ReportName"))).ToArray())
+            Dim Preview As String = Path.Combine(Folder, "view.csv")
+            OnWindow("frmRun", Sub(F)
+                                   Descendants(Find(F, "RibbonControl1")).OfType(Of RadioButton)().First(Function(T) T.Text = "Print Preview").PerformClick()
+                                   CType(Find(F, "PrintControl1"), DevExpress.XtraPrinting.Control.PrintControl).PrintingSystem.ExportToCsv(Preview, New DevExpress.XtraPrinting.CsvExportOptions())
+                                   F.Close()
+                               End Sub)
+            Listed.Row = 0
+            CType(Find(Reports, "UiCommandBar1"), ToolStrip).Items("mnuRun").PerformClick()
+            Assert.Equal(5, IO.File.ReadAllLines(Preview).Length - 1)
         End Using
         App.Close()
         Directory.Delete(Folder, True)
