@@ -220,12 +220,12 @@ Partial Public Class UsrViewTaskList
 						ActivityList = CustomSubEntityRelations.getActivityList(Me.HostFramework, Me.EntityDataMode,
 								Nothing, Me.ParentEntityID, Me.ParentEntityName, Me.ActivityStatusMode)
 					End If
-				Case EntityViewMode.EntityTabCopy
+				Case EntityViewMode.EntityTabCopy, EntityViewMode.TaskList
 
 					'--Get Activities for form attached to tab
 
 					Select Case EntityTabMode
-						Case EntityTabMode.Contacts
+						Case EntityTabMode.Contacts, EntityTabMode.ContactDetails
 							ActivityList = GetActivitiesforContact()
 						Case EntityTabMode.Companies
 							ActivityList = GetActivitiesforCompany()
@@ -236,7 +236,7 @@ Partial Public Class UsrViewTaskList
 					End Select
 
 
-				Case EntityViewMode.DateSearch, EntityViewMode.FullSearch, EntityViewMode.CustomEntityScheduler, EntityViewMode.dash_tl_Callback
+				Case EntityViewMode.DateSearch, EntityViewMode.FullSearch, EntityViewMode.CustomEntityScheduler, EntityViewMode.dash_tl_Callback, EntityViewMode.ViewAndLink
 
 					'--DateSearch, FullSearch
 					ActivityList = Me.GetActivities()

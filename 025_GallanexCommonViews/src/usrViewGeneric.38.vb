@@ -44,7 +44,7 @@ Partial Public Class usrViewGeneric
             End If
 
             If HostApplicationType = GallanexEnumorators.HostApplicationType.ACTnext Then
-                If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contacts Then
+                If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contacts OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contact Then
                     ' Only rows with an AbsolutePosition above 0 are pushed to the host.
                     If usrGridExGeneric.GridEX.GetRow.AbsolutePosition > 0 Then
                         Dim contact As Act.Framework.Contacts.Contact = GetContact(usrGridExGeneric.GridEX.GetRow)
@@ -107,7 +107,7 @@ Partial Public Class usrViewGeneric
                         End If
                     End If
 
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Companies Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Companies OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Company Then
                     If usrGridExGeneric.GridEX.GetRow.AbsolutePosition > 0 Then
                         Dim company As Company = GetCompany(usrGridExGeneric.GridEX.GetRow)
                         ' Requires the host to already have a current company; with none, the
@@ -155,7 +155,7 @@ Partial Public Class usrViewGeneric
                     End If
 
 
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Groups Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Groups OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Group Then
                     If usrGridExGeneric.GridEX.GetRow.AbsolutePosition > 0 Then
                         Dim group As Group = GetGroup(usrGridExGeneric.GridEX.GetRow)
                         ' Requires the host to already have a current group; with none, the
@@ -203,7 +203,7 @@ Partial Public Class usrViewGeneric
                     End If
 
 
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity Then
                     If usrGridExGeneric.GridEX.GetRow.AbsolutePosition > 0 Then
                         Dim opportunity As Opportunity = GetOpportunity(usrGridExGeneric.GridEX.GetRow)
                         If HostApplication.ApplicationState.CurrentOpportunity IsNot Nothing Then
@@ -267,13 +267,13 @@ Partial Public Class usrViewGeneric
             Else
                 ' Other hosts set the current record directly, with no ID check, no split-screen
                 ' check and no host list scroll.
-                If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contacts Then
+                If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contacts OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Contact Then
                     HostApplication.ApplicationState.CurrentContact = GetContact(usrGridExGeneric.GridEX.GetRow)
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Companies Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Companies OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Company Then
                     HostApplication.ApplicationState.CurrentCompany = GetCompany(usrGridExGeneric.GridEX.GetRow)
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Groups Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Groups OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Group Then
                     HostApplication.ApplicationState.CurrentGroup = GetGroup(usrGridExGeneric.GridEX.GetRow)
-                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities Then
+                ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities OrElse HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity Then
                     HostApplication.ApplicationState.CurrentOpportunity = GetOpportunity(usrGridExGeneric.GridEX.GetRow)
                 ElseIf HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.CustomEntities Then
                     SplitContainerSetRecordPosition(Me.GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow)) 'Get the current position of the sub entity panel splitters and save + store these values

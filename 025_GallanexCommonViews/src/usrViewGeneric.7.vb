@@ -208,7 +208,7 @@ Partial Public Class usrViewGeneric
 
                     End Select
 
-                Case ACTTableName.Contacts
+                Case ACTTableName.Contacts, ACTTableName.Contact
 
                     Dim finalContactFieldDescriptor As ContactFieldDescriptor = Classes.Contacts.GetContactFieldDescriptorByANY(CurrentDateFieldName, Me.HostFramework)
                     Dim EntityViewContactName As String = String.Empty
@@ -239,7 +239,7 @@ Partial Public Class usrViewGeneric
                     ' chosen date field.
                     Result = "( [CONTACT_CONTACT].[CREATE_DATE] BETWEEN '" & stbeg & "' AND '" & stend & "' )"
 
-                Case ACTTableName.Companies
+                Case ACTTableName.Companies, ACTTableName.Company
 
                     Dim finalCompanyFieldDescriptor As CompanyFieldDescriptor = Classes.Companies.GetCompanyFieldDescriptorByANY(CurrentDateFieldName, Me.HostFramework)
                     Dim EntityViewCompanyName As String = String.Empty
@@ -262,7 +262,7 @@ Partial Public Class usrViewGeneric
 
                     End Select
 
-                Case ACTTableName.Groups
+                Case ACTTableName.Groups, ACTTableName.Group
 
                     Dim finalGroupFieldDescriptor As GroupFieldDescriptor = Classes.Groups.GetGroupFieldDescriptorByANY(CurrentDateFieldName, Me.HostFramework)
                     Dim EntityViewGroupName As String = String.Empty

@@ -159,6 +159,13 @@ Partial Public Class UsrViewTaskList
 							AddHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
 					End Select
 
+				Case GallanexEnumorators.EntityViewMode.ViewAndLink
+					' The plug-in's task list opens its filter panels, which this designer closes
+					' (024's leaves them open).
+					UiPanelGroup2.Closed = False
+					For Each panel As Janus.Windows.UI.Dock.UIPanelBase In UiPanelGroup2.Panels
+						panel.Closed = False
+					Next
 			End Select
 		End Set
 	End Property

@@ -39,6 +39,31 @@ Public Class ContactListFiltersTests
     End Sub
 
     ''' <summary>
+    ''' In the Demo mode, with the enhanced activity tab on: Lee Carter's row selected in the contact list makes him the
+    ''' host's current contact, and the contact detail's Activities tab lists his open activity (his cleared one stays out).
+    ''' </summary>
+    <Fact>
+    Public Sub ContactListSelectionShowsTheContactsActivities()
+        Assert.Equal({"Lee Carter", "Follow up on quote"}, Run("lee"))
+    End Sub
+
+    ''' <summary>
+    ''' In the Demo mode, on a data file with one more call of the user's today: the plug-in's task list shows its Date
+    ''' Range panel; Today lists that call, All Dates also the open sample activity (the cleared one stays out).
+    ''' </summary>
+    <Fact>
+    Public Sub TaskListListsTodaysAndAllOpenActivities()
+        Dim Data As String = Host.SampleCopy()
+        Dim File As XElement = XElement.Load(Data)
+        File.Elements("Activity").First().AddAfterSelf(New XElement("Activity", New XElement("ID", Guid.NewGuid()), New XElement("TypeName", "Call"), New XElement("Priority", "High"),
+            New XElement("StartTime", Date.Today.AddHours(9)), New XElement("EndTime", Date.Today.AddHours(9.5)), New XElement("Regarding", "Call about samples today"),
+            New XElement("IsCleared", False), New XElement("IsTimeless", False), New XElement("OrganizerID", "00000000-0000-0000-0001-000000000001"),
+            New XElement("ContactIDs", "00000000-0000-0000-0002-000000000004"), New XElement("RecurCount", 1)))
+        File.Save(Data)
+        Assert.Equal({"Dates", "Today:Call about samples today", "All Dates:Call about samples today,Follow up on quote"}, Run("tasks", Data))
+    End Sub
+
+    ''' <summary>
     ''' In the Full mode, View › Toolkit Projects List opens the custom table's view with its default columns (a new
     ''' user's view has no saved layout: the view builds the default one and loads it back).
     ''' </summary>
@@ -76,15 +101,33 @@ Public Class ListHand
 
     Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         Host.Pump(1500)
-        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities"
-        FindPlugin(App, If(Contacts, "Demo", "Full"))
-        If Not Contacts Then
+        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities" OrElse Job = "lee"
+        FindPlugin(App, If(Contacts OrElse Job = "tasks", "Demo", "Full"))
+        If Job = "tasks" Then
+            Invoke("AddhandlersToolkit")
+            Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Act.UI.ITaskView")
+            App.UIActivityManager.DefaultView()
+            Host.Pump(500)
+            Dim TaskList As Gallanex.Common.Views.UsrViewTaskList = CType(Host.Find(App, "UsrViewTaskList"), Gallanex.Common.Views.UsrViewTaskList)
+            Dim Noted As New List(Of String)
+            If Host.Find(TaskList, "uiPanelDates").Visible Then Noted.Add("Dates")
+            ' each range picked in the Date Range panel's grid (its handler refreshes the list)
+            Dim Ranges As Janus.Windows.GridEX.GridEX = CType(Host.Find(TaskList, "GridEXDateRange"), Janus.Windows.GridEX.GridEX)
+            For Each Range As String In {"Today", "All Dates"}
+                Ranges.Row = Enumerable.Range(0, Ranges.RowCount).First(Function(I) CStr(Ranges.GetRow(I).Cells("key").Value) = Range)
+                Host.Pump(500)
+                Noted.Add(Range & ":" & String.Join(",", TaskList.oDSTasks.Tables("Tasks").Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("ACTIVITY Regarding"))).OrderBy(Function(T) T)))
+            Next
+            Texts = Noted.ToArray()
+            Return
+        ElseIf Not Contacts Then
             Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", If(Job = "company", Act.Framework.CustomEntities.ParentEntity.Company, Act.Framework.CustomEntities.ParentEntity.Contact), True, "Customer projects", Nothing)
             Invoke("PreferencesSaved")
         Else
             Invoke("AddhandlersToolkit")
         End If
         Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & If(Not Contacts, ".MasterSwitch.Gallanex.UI.iCustomView_PROJECTS", ".MasterSwitch.Act.UI.IContactListView"))
+        If Job = "lee" Then Switch(Value("PreferencesContactList"), "CurrentView.EnhanceActitityTab")
         If Job = "custom" Then
             Invoke("CustomViewsUpdateUI")
             Host.MenuItem(App, "act-ui://com.act/application/menu/view/PROJECTS").PerformClick()
@@ -114,7 +157,19 @@ Public Class ListHand
             Dim View As Gallanex.Common.Views.usrViewGeneric = CType(Host.Find(App, "usrViewContactList"), Gallanex.Common.Views.usrViewGeneric)
             Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_DateRange"), Janus.Windows.GridEX.GridEX)
             Texts = Enumerable.Range(0, Grid.RowCount).Select(Function(I) CStr(Grid.GetRow(I).DataRow.Key)).ToArray()
-            If Job = "cities" Then
+            If Job = "lee" Then
+                ' Lee Carter's row selected in the list, then the contact detail view's Activities tab: its list
+                Dim List As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX"), Janus.Windows.GridEX.GridEX)
+                List.Row = Enumerable.Range(0, List.RowCount).First(Function(I) CStr(CType(List.GetRow(I).DataRow, DataRowView)("CONTACT Contact")) = "Lee Carter")
+                Host.Pump(300)
+                App.UIContactManager.ShowDetailView()
+                Dim Tabs As TabControl = CType(Host.Find(App, "Tabs"), TabControl)
+                Tabs.SelectedTab = Tabs.TabPages("activitiesTab")
+                Host.Pump(1000)
+                Dim Tab As Gallanex.UI.Impact.usrTabControlTaskList = CType(Host.Find(App, "usrTaskListTabControlContactDetails"), Gallanex.UI.Impact.usrTabControlTaskList)
+                Dim Tasks As DataTable = CType(Tab.CurrentView, Gallanex.Common.Views.UsrViewTaskList).oDSTasks.Tables("Tasks")
+                Texts = {App.ApplicationState.CurrentContact.FullName}.Concat(Tasks.Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("ACTIVITY Regarding")))).ToArray()
+            ElseIf Job = "cities" Then
                 ' City picked for the first filter panel, Riverton alone ticked in its list (then the panel's handler of a changed tick)
                 Dim PickLists As ComboBox = CType(Host.Find(View, "cboFilterPickLists1"), ComboBox)
                 PickLists.SelectedItem = PickLists.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed)().First(Function(I) I.Text = "City")
