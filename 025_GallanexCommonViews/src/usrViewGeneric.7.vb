@@ -320,7 +320,7 @@ Partial Public Class usrViewGeneric
 
                     End Select
 
-                Case ACTTableName.Opportunities
+                Case ACTTableName.Opportunities, ACTTableName.Opportunity
 
                     Select Case EntityDataMode
 
