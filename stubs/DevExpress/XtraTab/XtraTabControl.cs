@@ -54,7 +54,57 @@ namespace DevExpress.XtraTab
 
         public DevExpress.Utils.DefaultBoolean HeaderAutoFill { get; set; }
 
-        public TabOrientation HeaderOrientation { get; set; }
+        private TabOrientation headerOrientation = TabOrientation.Default;
+
+        /// <summary>Horizontal on the left or right: the headers are drawn short and level, each as wide as the widest page's image and text.</summary>
+        public TabOrientation HeaderOrientation
+        {
+            get { return headerOrientation; }
+            set { headerOrientation = value; SizeSideHeaders(); }
+        }
+
+        private bool LevelSideHeaders
+        {
+            get { return headerOrientation == TabOrientation.Horizontal && (Alignment == System.Windows.Forms.TabAlignment.Left || Alignment == System.Windows.Forms.TabAlignment.Right); }
+        }
+
+        /// <summary>Level side headers: fixed-size, drawn here; ItemSize's width runs along the side, its height across it.</summary>
+        private void SizeSideHeaders()
+        {
+            if (!LevelSideHeaders || showTabHeader == DevExpress.Utils.DefaultBoolean.False) return;
+            int image = ImageList == null ? 0 : ImageList.ImageSize.Width + 4;
+            int across = 0;
+            foreach (System.Windows.Forms.TabPage page in base.TabPages)
+                across = System.Math.Max(across, System.Windows.Forms.TextRenderer.MeasureText(page.Text, Font).Width);
+            int along = System.Math.Max(Font.Height, ImageList == null ? 0 : ImageList.ImageSize.Height) + 8;
+            DrawMode = System.Windows.Forms.TabDrawMode.OwnerDrawFixed;
+            SizeMode = System.Windows.Forms.TabSizeMode.Fixed;
+            ItemSize = new System.Drawing.Size(along, across + image + 12);
+        }
+
+        /// <summary>A page's text (the designer sets it after adding the page) sizes the level side headers again.</summary>
+        protected override void OnControlAdded(System.Windows.Forms.ControlEventArgs e)
+        {
+            base.OnControlAdded(e);
+            e.Control.TextChanged += delegate { SizeSideHeaders(); };
+            SizeSideHeaders();
+        }
+
+        protected override void OnDrawItem(System.Windows.Forms.DrawItemEventArgs e)
+        {
+            base.OnDrawItem(e);
+            if (!LevelSideHeaders || e.Index < 0 || e.Index >= base.TabPages.Count) return;
+            System.Windows.Forms.TabPage page = base.TabPages[e.Index];
+            System.Drawing.Rectangle r = e.Bounds;
+            int x = r.Left + 6;
+            if (ImageList != null && page.ImageIndex >= 0 && page.ImageIndex < ImageList.Images.Count)
+            {
+                ImageList.Draw(e.Graphics, x, r.Top + (r.Height - ImageList.ImageSize.Height) / 2, page.ImageIndex);
+                x += ImageList.ImageSize.Width + 4;
+            }
+            System.Windows.Forms.TextRenderer.DrawText(e.Graphics, page.Text, Font, new System.Drawing.Rectangle(x, r.Top, r.Right - x, r.Height), ForeColor,
+                System.Windows.Forms.TextFormatFlags.VerticalCenter | System.Windows.Forms.TextFormatFlags.Left | System.Windows.Forms.TextFormatFlags.SingleLine);
+        }
 
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
 
@@ -74,6 +124,7 @@ namespace DevExpress.XtraTab
                     case TabHeaderLocation.Right: Alignment = System.Windows.Forms.TabAlignment.Right; break;
                     default: Alignment = System.Windows.Forms.TabAlignment.Top; break;
                 }
+                SizeSideHeaders();
             }
         }
 
