@@ -418,6 +418,10 @@ Partial Public Class frmAboutImpact
         Me.LinkLabel1.TabStop = True
         Me.LinkLabel1.Text = "Copyright Gallanex Computing, Inc."
         '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Visible = False
+        '
         'pnlBottom
         '
         Me.pnlBottom.Controls.Add(Me.uiBtnCancel)
