@@ -75,6 +75,30 @@ Public Class LicensedViewsTests
         Assert.Equal({"frmWelcomeWizard", "frmAboutImpact"}, Noted(1))
     End Sub
 
+    ''' <summary>
+    ''' In the Impact mode, Tools › the plug-in's item opens the settings window: each of its eight side tabs lies inside
+    ''' the tab control (its middle there, where a click reaches it), and no other control of the window lies over the
+    ''' Other page's lowest row (Run Report, Auto Refresh).
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsWindowShowsEveryTabAndWholePages()
+        Dim Noted As String()() = Run("Impact", "settings")
+        Assert.Equal({"About", "Modules", "Tables", "Activities", "Templates", "Math", "Nav Bar", "Other"}, Noted(0))
+        Assert.Empty(Noted(3))
+    End Sub
+
+    ''' <summary>
+    ''' In the Impact mode, the settings window's Math › Create Formula: a name and a result field given in the editor's
+    ''' boxes, Save and Close: the Math page lists the formula under that name with that field, and Modify Formula
+    ''' reopens it with them.
+    ''' </summary>
+    <Fact>
+    Public Sub FormulaCreatedInSettingsWindowIsListedByNameAndField()
+        Dim Noted As String()() = Run("Impact", "formula")
+        Assert.Equal({"MARGIN [City]"}, Noted(3))
+        Assert.Equal({"MARGIN City"}, Noted(0))
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -209,6 +233,43 @@ Public Class LicensedHand
                 Answer = DialogResult.No
                 Closer.Start()
                 Scheduled.Add(CStr(Records() - Before))
+            ElseIf Job = "settings" OrElse Job = "formula" Then
+                Closer.Stop()
+                Dim Item = Function(F As Form, Name As String) F.GetType().GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)
+                ' The editor: a user's hand types only into the boxes it can see (the name box upper-cases what is typed).
+                Dim Give As Action(Of Form) = Sub(F)
+                                                  Dim Box As Control = Host.Find(F, "txtName")
+                                                  Dim Field As ComboBox = CType(Host.Find(F, "cboContactFields"), ComboBox)
+                                                  If Box.Visible Then Box.Text = "MARGIN"
+                                                  If Field.Visible Then Field.SelectedIndex = Field.FindStringExact("City")
+                                                  Item(F, "bbSaveAndClose").PerformClick()
+                                              End Sub
+                Dim Reopened As Action(Of Form) = Sub(F)
+                                                      Shown.Add(Host.Find(F, "txtName").Text & " " & Host.Find(F, "cboContactFields").Text)
+                                                      F.Close()
+                                                  End Sub
+                Host.OnWindows("frmAboutImpact", New Action(Of Form)(Sub(F)
+                                                                        Dim Tabs As TabControl = CType(Host.Find(F, "XtraTabControl1"), TabControl)
+                                                                        If Job = "settings" Then
+                                                                            For I As Integer = 0 To Tabs.TabCount - 1
+                                                                                Dim R As Drawing.Rectangle = Tabs.GetTabRect(I)
+                                                                                If Tabs.ClientRectangle.Contains(R.X + R.Width \ 2, R.Y + R.Height \ 2) Then Shown.Add(Tabs.TabPages(I).Text.Trim())
+                                                                            Next
+                                                                            Tabs.SelectedTab = Tabs.TabPages("TabOther")
+                                                                            Dim Lowest As Control = Tabs.SelectedTab.Controls.Cast(Of Control).Where(Function(C) C.Visible).OrderBy(Function(C) C.Bottom).Last()
+                                                                            Dim Bottom As Integer = F.PointToClient(Tabs.SelectedTab.PointToScreen(New Drawing.Point(0, Lowest.Bottom))).Y
+                                                                            Listed.AddRange(F.Controls.Cast(Of Control).Where(Function(C) C IsNot Tabs AndAlso C.Visible AndAlso C.Top < Bottom).Select(Function(C) C.Name & " over " & Lowest.Name))
+                                                                        Else
+                                                                            Tabs.SelectedTab = Tabs.TabPages("TabMath")
+                                                                            CType(Host.Find(F, "UiBtnMathNew"), Button).PerformClick()
+                                                                            Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(F, "GridEX_MathFunctions"), Janus.Windows.GridEX.GridEX)
+                                                                            Listed.AddRange(Enumerable.Range(0, Grid.RowCount).Select(Function(I) CType(Grid.GetRow(I).DataRow, DataRowView)).Select(Function(R) R("Name").ToString() & " " & R("ResultField").ToString()))
+                                                                            Grid.Row = 0
+                                                                            CType(Host.Find(F, "UiBtnMathEdit"), Button).PerformClick()
+                                                                        End If
+                                                                        F.Close()
+                                                                    End Sub), "frmMathFunctionEdit", Give, "frmMathFunctionEdit", Reopened)
+                Host.MenuItem(App, "act-ui://com.act/application/menu/tools/IMPMenu").PerformClick()
             Else
                 Invoke("PreferencesSaved")
                 Dim Bar As Object = Value("_UltraExplorerBar")
