@@ -50,13 +50,24 @@ namespace Janus.Windows.GridEX
 
         public bool MultipleValues { get; set; }
 
+        private string dataMember;
+        private string caption;
+        private bool visible = true;
+        private int width = 100;
+
         /// <summary>The field of the data source the column shows.</summary>
-        public string DataMember { get; set; }
+        public string DataMember { get { return dataMember; } set { dataMember = value; Changed(); } }
 
         /// <summary>The header text; RetrieveStructure sets it to the field's name.</summary>
-        public string Caption { get; set; }
+        public string Caption { get { return caption; } set { caption = value; Changed(); } }
 
-        public bool Visible { get; set; } = true;
+        public bool Visible { get { return visible; } set { visible = value; Changed(); } }
+
+        /// <summary>Tells the grid showing the column's table that what it shows of the column changed.</summary>
+        private void Changed()
+        {
+            if (Table != null && Table.GridEX != null) Table.GridEX.ColumnsChanged(Table);
+        }
 
         /// <summary>Whether the field chooser offers the column.</summary>
         public bool ShowInFieldChooser { get; set; } = true;
@@ -74,10 +85,10 @@ namespace Janus.Windows.GridEX
         public int Position
         {
             get { return position < 0 ? Index : position; }
-            set { position = value; }
+            set { position = value; Changed(); }
         }
 
-        public int Width { get; set; } = 100;
+        public int Width { get { return width; } set { width = value; Changed(); } }
 
         public string HeaderToolTip { get; set; }
 

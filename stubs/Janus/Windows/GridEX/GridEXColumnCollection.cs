@@ -6,6 +6,9 @@ namespace Janus.Windows.GridEX
 {
     public class GridEXColumnCollection : List<GridEXColumn>
     {
+        /// <summary>The table whose columns these are (null for a collection of no table).</summary>
+        internal GridEXTable Owner;
+
         /// <summary>The column shown at the given display position (GridEXColumn.Position), or null.</summary>
         public GridEXColumn GetColumnInPosition(int position)
         {
@@ -39,7 +42,8 @@ namespace Janus.Windows.GridEX
             return column != null && Remove(column);
         }
 
-        // Adding, inserting and removing keep each column's Index its place in the collection.
+        // Adding, inserting and removing keep each column's Index its place in the collection and its Table the owner, and
+        // tell the grid showing the table.
         public new void Add(GridEXColumn column) { base.Add(column); Renumber(); }
         public new void Insert(int index, GridEXColumn column) { base.Insert(index, column); Renumber(); }
         public new bool Remove(GridEXColumn column) { bool done = base.Remove(column); Renumber(); return done; }
@@ -48,7 +52,11 @@ namespace Janus.Windows.GridEX
         private void Renumber()
         {
             for (int i = 0; i < Count; i++)
+            {
                 base[i].Index = i;
+                if (Owner != null) base[i].Table = Owner;
+            }
+            if (Owner != null && Owner.GridEX != null) Owner.GridEX.ColumnsChanged(Owner);
         }
     }
 }

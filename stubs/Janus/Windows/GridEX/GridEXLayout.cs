@@ -23,7 +23,8 @@ namespace Janus.Windows.GridEX
         public void Update() { }
 
         /// <summary>Adds to the table the root-table columns the layout text names, in the form GridEX.SaveLayoutFile
-        /// writes (key, field, caption, visibility, width); a layout without text adds none.</summary>
+        /// writes (key, field, caption, visibility, width, position; ActAsSelector for the row checks' column); a layout
+        /// without text adds none.</summary>
         internal void FillColumns(GridEXTable table)
         {
             if (string.IsNullOrEmpty(LayoutString)) return;
@@ -38,6 +39,9 @@ namespace Janus.Windows.GridEX
                 if (bool.TryParse(e.GetAttribute("Visible"), out visible)) c.Visible = visible;
                 int width;
                 if (int.TryParse(e.GetAttribute("Width"), out width)) c.Width = width;
+                if (int.TryParse(e.GetAttribute("Position"), out width)) c.Position = width;
+                bool selector;
+                if (bool.TryParse(e.GetAttribute("ActAsSelector"), out selector)) c.ActAsSelector = selector;
                 table.AddColumn(c);
             }
         }

@@ -74,8 +74,8 @@ namespace Janus.Windows.GridEX
                     cell.Column = column;
                     cell.Row = this;
                     System.ComponentModel.PropertyDescriptor prop = props[column.DataMember ?? column.Key];
-                    cell.Value = prop == null ? null : prop.GetValue(DataRow);
-                    cell.Property = prop;
+                    cell.Value = column.ActAsSelector ? IsChecked : prop == null ? null : prop.GetValue(DataRow);
+                    cell.Property = column.ActAsSelector ? null : prop;
                     cell.Component = DataRow;
                     cells.Add(cell);
                 }

@@ -10,6 +10,8 @@ namespace Janus.Windows.GridEX
     public class GridEXTable
     {
         private readonly GridEXColumnCollection columns = new GridEXColumnCollection();
+
+        public GridEXTable() { columns.Owner = this; }
         private readonly GridEXSortKeyCollection sortKeys = new GridEXSortKeyCollection();
         private readonly GridEXGroupCollection groups = new GridEXGroupCollection();
         private readonly List<GridEXTable> childTables = new List<GridEXTable>();
