@@ -23,7 +23,7 @@ namespace Janus.Windows.GridEX
         public void Update() { }
 
         /// <summary>Adds to the table the root-table columns the layout text names, in the form GridEX.SaveLayoutFile
-        /// writes (key, field, caption, visibility, width, position; ActAsSelector for the row checks' column); a layout
+        /// writes (key, field, caption, visibility, width, position, format; ActAsSelector for the row checks' column); a layout
         /// without text adds none.</summary>
         internal void FillColumns(GridEXTable table)
         {
@@ -40,6 +40,7 @@ namespace Janus.Windows.GridEX
                 int width;
                 if (int.TryParse(e.GetAttribute("Width"), out width)) c.Width = width;
                 if (int.TryParse(e.GetAttribute("Position"), out width)) c.Position = width;
+                if (e.HasAttribute("FormatString")) c.FormatString = e.GetAttribute("FormatString");
                 bool selector;
                 if (bool.TryParse(e.GetAttribute("ActAsSelector"), out selector)) c.ActAsSelector = selector;
                 table.AddColumn(c);
