@@ -23,8 +23,8 @@ Public Class ContactListFiltersTests
 
     ''' <summary>
     ''' In the Demo mode, on a data file whose City field has a pick list of the cities (as ACT! binds one to a field):
-    ''' picked for the contact list's first filter panel, the panel lists the cities, and Riverton left ticked alone
-    ''' narrows the list to its contacts.
+    ''' picked for the contact list's first filter panel, the panel lists the cities, and a click on Riverton's tick (the
+    ''' others unticked) narrows the list to its contacts.
     ''' </summary>
     <Fact>
     Public Sub ContactListNarrowsToTheCityTickedInItsFilterPanel()
@@ -36,6 +36,14 @@ Public Class ContactListFiltersTests
         File.Elements("Field").First(Function(F) F.Element("Column").Value = "BUSINESS_CITY").Add(New XElement("PickList", "Cities"))
         File.Save(Data)
         Assert.Equal({"Lee Carter", "Sam Ortiz"}, Run("cities", Data))
+    End Sub
+
+    ''' <summary>
+    ''' In the Demo mode, a click on the tick of the contact list's first colour rule turns the rule on, a second click off.
+    ''' </summary>
+    <Fact>
+    Public Sub ColourRuleTickTurnsItsRuleOnAndOff()
+        Assert.Equal({"True", "False"}, Run("colours"))
     End Sub
 
     ''' <summary>
@@ -76,7 +84,7 @@ Public Class ListHand
 
     Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         Host.Pump(1500)
-        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities"
+        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities" OrElse Job = "colours"
         FindPlugin(App, If(Contacts, "Demo", "Full"))
         If Not Contacts Then
             Gallanex.Common.Classes.CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", If(Job = "company", Act.Framework.CustomEntities.ParentEntity.Company, Act.Framework.CustomEntities.ParentEntity.Contact), True, "Customer projects", Nothing)
@@ -118,13 +126,31 @@ Public Class ListHand
                 ' City picked for the first filter panel, Riverton alone ticked in its list (then the panel's handler of a changed tick)
                 Dim PickLists As ComboBox = CType(Host.Find(View, "cboFilterPickLists1"), ComboBox)
                 PickLists.SelectedItem = PickLists.Items.Cast(Of Gallanex.Common.Utilities.Objects.ObjectNamed)().First(Function(I) I.Text = "City")
-                For Each Row As Janus.Windows.GridEX.GridEXRow In CType(Host.Find(View, "GridEX_Custom1"), Janus.Windows.GridEX.GridEX).GetRows()
-                    Row.IsChecked = CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton"
-                Next
-                GetType(Gallanex.Common.Views.usrViewGeneric).GetMethod("GridEX_Custom1_CellValueChanged", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(View, {Nothing, Nothing})
+                Dim Cities As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_Custom1"), Janus.Windows.GridEX.GridEX)
+                Cities.UnCheckAllRecords()
+                Click(Cities, Cities.GetRows().First(Function(Row) CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton").Position)
                 Texts = CType(CType(Host.Find(View, "GridEX"), Janus.Windows.GridEX.GridEX).DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("CONTACT Contact"))).ToArray()
+            ElseIf Job = "colours" Then
+                ' the rule's Enabled as the panel binds it again after each click
+                Dim Rules As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_ColorRules"), Janus.Windows.GridEX.GridEX)
+                Dim Enabled As New List(Of String)
+                For Each Turn As Integer In {1, 2}
+                    Click(Rules, 0)
+                    Enabled.Add(CStr(Rules.GetRow(0).DataRow.Enabled))
+                Next
+                Texts = Enabled.ToArray()
             End If
         End If
+    End Sub
+
+    ''' <summary>A click of the mouse on the tick (the first column) of a row of a grid.</summary>
+    Private Shared Sub Click(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Row As Integer)
+        Dim Cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(Grid.Columns.Cast(Of DataGridViewColumn)().First(Function(C) C.DisplayIndex = 0).Index, Row, False)
+        Dim Mouse As New MouseEventArgs(MouseButtons.Left, 1, Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2, 0)
+        For Each Name As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(Control).GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Grid, {Mouse})
+        Next
+        Host.Pump(300)
     End Sub
 
 End Class

@@ -40,6 +40,35 @@ Public Class OpportunityListTests
     End Sub
 
     ''' <summary>
+    ''' The opportunity grid shows the columns of the list's default layout (the grid's design-time layout), by their captions,
+    ''' and each sample opportunity's name and total in them.
+    ''' </summary>
+    <Fact>
+    Public Sub OpportunityGridShowsTheDefaultLayoutsColumns()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form
+                Dim List As New UsrViewOpportunityList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.FilterView, GallanexEnumorators.EntityTabMode.Cases)
+                form.Controls.Add(List)
+                form.Show()
+                List.RefreshOpportunityListPlus()
+
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(List.Controls.Find("GridEX_Opps", True)(0), Janus.Windows.GridEX.GridEX)
+                Dim Shown As DataGridViewColumn() = Grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(C) C.Visible).OrderBy(Function(C) C.DisplayIndex).ToArray()
+                Assert.Equal({"Contact", "Company", "Record Manager", "Name", "Stage", "Status", "Total", "Weighted"}, Shown.Select(Function(C) C.HeaderText).ToArray())
+                Dim Name As Integer = Shown(3).Index, Total As Integer = Shown(6).Index
+                Assert.Equal({"Kitchen fit-out 4500", "Tool supply 2025 12000"}, Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(R) R.Cells(Name).FormattedValue & " " & R.Cells(Total).FormattedValue).OrderBy(Function(T) T).ToArray())
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The list's default colour rule "Total > $10,000" (on the Total column) shows in the grid: the Total cell of the 12,000
     ''' opportunity is drawn in the rule's back colour, that of the 4,500 one is not.
     ''' </summary>
