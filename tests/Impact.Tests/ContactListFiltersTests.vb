@@ -39,11 +39,12 @@ Public Class ContactListFiltersTests
     End Sub
 
     ''' <summary>
-    ''' In the Demo mode, a click on the tick of the contact list's first colour rule turns the rule on, a second click off.
+    ''' In the Demo mode, a click on the tick of the contact list's first colour rule (on by default) turns the rule off, a
+    ''' second click on again.
     ''' </summary>
     <Fact>
     Public Sub ColourRuleTickTurnsItsRuleOnAndOff()
-        Assert.Equal({"True", "False"}, Run("colours"))
+        Assert.Equal({"True", "False", "True"}, Run("colours"))
     End Sub
 
     ''' <summary>
@@ -133,7 +134,7 @@ Public Class ListHand
             ElseIf Job = "colours" Then
                 ' the rule's Enabled as the panel binds it again after each click
                 Dim Rules As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_ColorRules"), Janus.Windows.GridEX.GridEX)
-                Dim Enabled As New List(Of String)
+                Dim Enabled As New List(Of String) From {CStr(Rules.GetRow(0).DataRow.Enabled)}
                 For Each Turn As Integer In {1, 2}
                     Click(Rules, 0)
                     Enabled.Add(CStr(Rules.GetRow(0).DataRow.Enabled))
