@@ -64,6 +64,15 @@ Public Class ContactListFiltersTests
     End Sub
 
     ''' <summary>
+    ''' In the Demo mode, the contact list's filter group (tiled side by side, as its panel info says) fits its shown
+    ''' panels within its width, so that each can be reached.
+    ''' </summary>
+    <Fact>
+    Public Sub ContactListFilterPanelsLieWithinTheirGroup()
+        Assert.Equal({"Date Range:True", "Record Manager:True", "Picklist 1:True", "Picklist 2:True", "Lookup:True", "Color Rules:True"}, Run("tiles"))
+    End Sub
+
+    ''' <summary>
     ''' In the Demo mode, a click on the tick of the contact list's first colour rule (on by default) turns the rule off, a
     ''' second click on again.
     ''' </summary>
@@ -110,7 +119,7 @@ Public Class ListHand
 
     Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         Host.Pump(1500)
-        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities" OrElse Job = "lee" OrElse Job = "colours"
+        Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities" OrElse Job = "lee" OrElse Job = "colours" OrElse Job = "tiles"
         FindPlugin(App, If(Contacts OrElse Job = "tasks", "Demo", "Full"))
         If Job = "tasks" Then
             Invoke("AddhandlersToolkit")
@@ -186,6 +195,10 @@ Public Class ListHand
                 Cities.UnCheckAllRecords()
                 Click(Cities, Cities.GetRows().First(Function(Row) CType(Row.DataRow, Act.Framework.PickLists.PickListItem).Value.ToString() = "Riverton").Position)
                 Texts = CType(CType(Host.Find(View, "GridEX"), Janus.Windows.GridEX.GridEX).DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("CONTACT Contact"))).ToArray()
+            ElseIf Job = "tiles" Then
+                ' each shown panel of the filter group, and whether it lies within the group
+                Dim Group As Janus.Windows.UI.Dock.UIPanelGroup = CType(Host.Find(View, "UiPanelGroup2"), Janus.Windows.UI.Dock.UIPanelGroup)
+                Texts = Group.Panels.Cast(Of Janus.Windows.UI.Dock.UIPanelBase)().Where(Function(P) P.Visible).Select(Function(P) P.Text & ":" & Group.ClientRectangle.Contains(P.Bounds).ToString()).ToArray()
             ElseIf Job = "colours" Then
                 ' the rule's Enabled as the panel binds it again after each click
                 Dim Rules As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_ColorRules"), Janus.Windows.GridEX.GridEX)

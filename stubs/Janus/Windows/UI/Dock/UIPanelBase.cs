@@ -96,7 +96,7 @@ namespace Janus.Windows.UI.Dock
             Shown = value;
             base.SetVisibleCore(value);
             if (parentGroup != null)
-                parentGroup.ArrangeNavigator();
+                parentGroup.ArrangePanels();
         }
 
         public Janus.Windows.UI.InheritableBoolean CaptionVisible { get; set; }

@@ -1,6 +1,6 @@
-// Stands in for Janus.Windows.UI.Dock.UIPanelGroup: a panel holding other panels, shown as tabs or tiles;
-// in the Outlook-navigator style, the selected panel under a caption with its name, above a stack of
-// buttons, one per panel, that select it.
+// Stands in for Janus.Windows.UI.Dock.UIPanelGroup: a panel holding other panels, shown as tiles fitted to
+// the group (side by side or stacked) or one at a time under a strip of tabs; in the Outlook-navigator style,
+// the selected panel under a caption with its name, above a stack of buttons, one per panel, that select it.
 using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
@@ -24,7 +24,7 @@ namespace Janus.Windows.UI.Dock
         public PanelGroupStyle GroupStyle
         {
             get { return groupStyle; }
-            set { groupStyle = value; ArrangeNavigator(); }
+            set { groupStyle = value; ArrangePanels(); }
         }
 
         // Settings kept as set.
@@ -59,7 +59,7 @@ namespace Janus.Windows.UI.Dock
             {
                 if (value == SelectedPanel) { selectedPanel = value; return; }
                 selectedPanel = value;
-                ArrangeNavigator();
+                ArrangePanels();
                 if (SelectedPanelChanged != null) SelectedPanelChanged(this, new PanelActionEventArgs(value));
             }
         }
@@ -72,8 +72,8 @@ namespace Janus.Windows.UI.Dock
         internal void PanelAdded(UIPanelBase panel)
         {
             Controls.Add(panel);
-            panel.TextChanged += delegate { ArrangeNavigator(); };
-            ArrangeNavigator();
+            panel.TextChanged += delegate { ArrangePanels(); };
+            ArrangePanels();
         }
 
         internal void PanelRemoved(UIPanelBase panel)
@@ -84,20 +84,136 @@ namespace Janus.Windows.UI.Dock
                 buttons.Remove(panel);
                 button.Dispose();
             }
+            if (tabs.TryGetValue(panel, out button))
+            {
+                tabs.Remove(panel);
+                button.Dispose();
+            }
             if (selectedPanel == panel)
                 selectedPanel = null;
-            ArrangeNavigator();
+            ArrangePanels();
+        }
+
+        /// <summary>Whether the manager has laid the group out as its panel info says (the designer's sizes are set by then).</summary>
+        private bool laidOut;
+
+        /// <summary>The manager gives the group the style of its panel info (which holds over the designer's GroupStyle) and lays it out.</summary>
+        internal void LayOut(PanelGroupStyle style)
+        {
+            laidOut = true;
+            GroupStyle = style;
+        }
+
+        /// <summary>Each panel's share of the group's width (height), its designer extent when the group is first laid out.</summary>
+        private readonly Dictionary<UIPanelBase, int> shares = new Dictionary<UIPanelBase, int>();
+        private Panel tabStrip;
+        private readonly Dictionary<UIPanelBase, Button> tabs = new Dictionary<UIPanelBase, Button>();
+
+        /// <summary>A resized group lays out its panels again.</summary>
+        protected override void OnResize(System.EventArgs e)
+        {
+            base.OnResize(e);
+            ArrangePanels();
+        }
+
+        /// <summary>
+        /// Lays out the panels as the group's style says: the navigator; once the manager has laid the group out,
+        /// tiles side by side (HorizontalTiles) or stacked (VerticalTiles), the shown panels sharing the group's width
+        /// (height) as their designer extents do, with the splitter's gap between them; or tabs (Tab), one panel at a
+        /// time under a strip of buttons, one per shown panel, that select it. Other styles keep the panels as placed.
+        /// </summary>
+        internal void ArrangePanels()
+        {
+            if (groupStyle == PanelGroupStyle.OutlookNavigator)
+                ArrangeNavigator();
+            else if (!laidOut)
+                return;
+            else if (groupStyle == PanelGroupStyle.HorizontalTiles || groupStyle == PanelGroupStyle.TiledHorizontal)
+                ArrangeTiles(true);
+            else if (groupStyle == PanelGroupStyle.VerticalTiles || groupStyle == PanelGroupStyle.TiledVertical)
+                ArrangeTiles(false);
+            else if (groupStyle == PanelGroupStyle.Tab || groupStyle == PanelGroupStyle.Tabbed || groupStyle == PanelGroupStyle.TabGroup)
+                ArrangeTabs();
+        }
+
+        private void ArrangeTiles(bool sideBySide)
+        {
+            List<UIPanelBase> shown = new List<UIPanelBase>();
+            int total = 0;
+            foreach (UIPanelBase panel in panels)
+            {
+                if (!shares.ContainsKey(panel))
+                    shares[panel] = System.Math.Max(1, sideBySide ? panel.Width : panel.Height);
+                if (!panel.Shown)
+                    continue;
+                shown.Add(panel);
+                total += shares[panel];
+            }
+            Rectangle area = DisplayRectangle;
+            int room = (sideBySide ? area.Width : area.Height) - SplitterSize * System.Math.Max(0, shown.Count - 1);
+            int at = 0, given = 0;
+            for (int i = 0; i < shown.Count; i++)
+            {
+                int extent = i == shown.Count - 1 ? room - given : room * shares[shown[i]] / total;
+                shown[i].Dock = System.Windows.Forms.DockStyle.None;
+                if (sideBySide)
+                    shown[i].SetBounds(area.X + at, area.Y, System.Math.Max(0, extent), area.Height);
+                else
+                    shown[i].SetBounds(area.X, area.Y + at, area.Width, System.Math.Max(0, extent));
+                given += extent;
+                at += extent + SplitterSize;
+            }
+        }
+
+        private void ArrangeTabs()
+        {
+            if (tabStrip == null)
+            {
+                tabStrip = new Panel { Dock = System.Windows.Forms.DockStyle.Top, Height = 24 };
+                Controls.Add(tabStrip);
+            }
+            UIPanelBase selected = SelectedPanel;
+            if (selected != null && !selected.Shown)
+                selected = null;
+            foreach (UIPanelBase panel in panels)
+                if (selected == null && panel.Shown)
+                    selected = panel;
+            int left = 0;
+            foreach (UIPanelBase panel in panels)
+            {
+                Button tab;
+                if (!tabs.TryGetValue(panel, out tab))
+                {
+                    UIPanelBase target = panel;
+                    tab = new Button { FlatStyle = FlatStyle.Flat };
+                    tab.Click += delegate { SelectedPanel = target; };
+                    tabs[panel] = tab;
+                    tabStrip.Controls.Add(tab);
+                }
+                tab.Text = panel.Text;
+                tab.BackColor = panel == selected ? SystemColors.Window : SystemColors.Control;
+                tab.Font = new Font(Font, panel == selected ? FontStyle.Bold : FontStyle.Regular);
+                tab.Visible = panel.Shown;
+                panel.Dock = System.Windows.Forms.DockStyle.Fill;
+                if (!panel.Shown)
+                    continue;
+                int width = TextRenderer.MeasureText(panel.Text, tab.Font).Width + 16;
+                tab.SetBounds(left, 0, width, tabStrip.Height);
+                left += width;
+            }
+            // Docked first, so that it takes the top and the selected panel fills what is left.
+            tabStrip.SendToBack();
+            if (selected != null)
+                selected.BringToFront();
         }
 
         /// <summary>
         /// In the Outlook-navigator style: the caption (the selected panel's text) at the top, a button per
         /// shown panel (its large image and text) stacked at the bottom, and the selected panel filling the
-        /// space between; a button's click selects its panel. Other styles keep the panels as placed.
+        /// space between; a button's click selects its panel.
         /// </summary>
-        internal void ArrangeNavigator()
+        private void ArrangeNavigator()
         {
-            if (groupStyle != PanelGroupStyle.OutlookNavigator)
-                return;
             if (navigatorButtons == null)
             {
                 navigatorCaption = new Label { Dock = System.Windows.Forms.DockStyle.Top, Height = 26, TextAlign = ContentAlignment.MiddleLeft, BackColor = SystemColors.ControlDark, ForeColor = SystemColors.ControlLightLight, Font = new Font(Font, FontStyle.Bold) };

@@ -11,10 +11,10 @@ namespace Janus.Windows.UI.Dock
 
         /// <summary>
         /// Docks each top-level panel (or group) as the designer's panel info says: its side of the container,
-        /// its width (left, right) or height (top, bottom), and whether it shows (never while Closed); a group then
-        /// lays out its panels. The panels dock inside the container's other docked controls, in the manager's
-        /// order (the first outermost), and the container's filling controls get what is left. Panels with no
-        /// docking info (floating) keep the place the designer gives them.
+        /// its width (left, right) or height (top, bottom), and whether it shows (never while Closed); each group
+        /// (at any depth) then lays out its panels in the style its info gives. The panels dock inside the container's
+        /// other docked controls, in the manager's order (the first outermost), and the container's filling controls
+        /// get what is left. Panels with no docking info (floating) keep the place the designer gives them.
         /// </summary>
         private void DockPanels()
         {
@@ -40,16 +40,30 @@ namespace Janus.Windows.UI.Dock
                     if (!docked.Contains(panel))
                         docked.Add(panel);
                 }
-                UIPanelGroup group = panel as UIPanelGroup;
-                if (group != null)
-                    group.ArrangeNavigator();
             }
+            LayOutGroups(panels);
             if (ContainerControl == null)
                 return;
             foreach (System.Windows.Forms.Control control in new System.Collections.ArrayList(ContainerControl.Controls))
                 if (control.Dock == System.Windows.Forms.DockStyle.Fill && (!(control is UIPanelBase) || ((UIPanelBase)control).DockStyle == PanelDockStyle.Fill))
                     ContainerControl.Controls.SetChildIndex(control, 0);
             ContainerControl.PerformLayout();
+        }
+
+        /// <summary>Each group (at any depth) whose panel info gives a group style is laid out in that style.</summary>
+        private void LayOutGroups(System.Collections.Generic.IEnumerable<UIPanelBase> list)
+        {
+            foreach (UIPanelBase panel in list)
+            {
+                UIPanelGroup group = panel as UIPanelGroup;
+                if (group == null)
+                    continue;
+                object[] info;
+                int style = panelInfo.TryGetValue(group.Id, out info) ? System.Array.FindIndex(info, o => o is PanelGroupStyle) : -1;
+                if (style >= 0)
+                    group.LayOut((PanelGroupStyle)info[style]);
+                LayOutGroups(group.Panels);
+            }
         }
 
         /// <summary>The panels the manager docks.</summary>
