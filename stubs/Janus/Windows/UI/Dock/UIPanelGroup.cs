@@ -107,6 +107,7 @@ namespace Janus.Windows.UI.Dock
         /// <summary>Each panel's share of the group's width (height), its designer extent when the group is first laid out.</summary>
         private readonly Dictionary<UIPanelBase, int> shares = new Dictionary<UIPanelBase, int>();
         private Panel tabStrip;
+        private Font selectedTabFont;
         private readonly Dictionary<UIPanelBase, Button> tabs = new Dictionary<UIPanelBase, Button>();
 
         /// <summary>A resized group lays out its panels again.</summary>
@@ -170,6 +171,7 @@ namespace Janus.Windows.UI.Dock
             if (tabStrip == null)
             {
                 tabStrip = new Panel { Dock = System.Windows.Forms.DockStyle.Top, Height = 24 };
+                selectedTabFont = new Font(Font, FontStyle.Bold);
                 Controls.Add(tabStrip);
             }
             UIPanelBase selected = SelectedPanel;
@@ -192,7 +194,7 @@ namespace Janus.Windows.UI.Dock
                 }
                 tab.Text = panel.Text;
                 tab.BackColor = panel == selected ? SystemColors.Window : SystemColors.Control;
-                tab.Font = new Font(Font, panel == selected ? FontStyle.Bold : FontStyle.Regular);
+                tab.Font = panel == selected ? selectedTabFont : Font;
                 tab.Visible = panel.Shown;
                 panel.Dock = System.Windows.Forms.DockStyle.Fill;
                 if (!panel.Shown)
