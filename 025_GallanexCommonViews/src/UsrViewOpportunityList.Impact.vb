@@ -28,6 +28,14 @@ Partial Public Class UsrViewOpportunityList
         Me.usrGridExOpps.Dock = DockStyle.Fill
         Me.uiPanelOpportunities.Controls.Add(Me.usrGridExOpps)
         Me.usrGridExOpps.GridEXAddHandlers()
+        ' As the task list's constructor: the layout folder, the factory layout (the grid's design-time columns) made at the first
+        ' start, then the current layout, else the factory one, loaded; the load gives each column its field, which the refresh
+        ' fills it from.
+        If Not IO.Directory.Exists(PreferencesOLP.AppLayoutFolder) Then IO.Directory.CreateDirectory(PreferencesOLP.AppLayoutFolder)
+        CreateBaseLayout(Me.usrGridExOpps.GridEX_Opps)
+        Dim Layout As String = PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameCurrentLayout(EntityViewMode.ToString)
+        If Not IO.File.Exists(Layout) Then Layout = PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameBaseLayoutFactory
+        GridExFunctions.GridExLoadLayouts(Layout, PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameBaseLayoutFactory, Me.usrGridExOpps.GridEX_Opps, HostFramework, GetDataMembersColorRule(), ACTData.ACTTableName.ACT_OPPORTUNITY, Nothing)
         Me.usrProcessTreeView = New TriStateTreeView(HostApplication, HostFramework, Me, ImageListCheckStates)
         Me.usrProcessTreeView.Dock = DockStyle.Fill
         Me.uiPanelProcessContainer.Controls.Add(Me.usrProcessTreeView)

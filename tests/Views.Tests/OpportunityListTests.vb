@@ -13,7 +13,7 @@ Public Class OpportunityListTests
 
     ''' <summary>
     ''' The opportunity grid shows the columns of the list's default layout (the grid's design-time layout), by their captions,
-    ''' and each sample opportunity's name and total in them.
+    ''' and each sample opportunity's name, contact, company, stage and total in them.
     ''' </summary>
     <Fact>
     Public Sub OpportunityGridShowsTheDefaultLayoutsColumns()
@@ -32,8 +32,10 @@ Public Class OpportunityListTests
                 Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(List.Controls.Find("GridEX_Opps", True)(0), Janus.Windows.GridEX.GridEX)
                 Dim Shown As DataGridViewColumn() = Grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(C) C.Visible).OrderBy(Function(C) C.DisplayIndex).ToArray()
                 Assert.Equal({"Contact", "Company", "Record Manager", "Name", "Stage", "Status", "Total", "Weighted"}, Shown.Select(Function(C) C.HeaderText).ToArray())
-                Dim Name As Integer = Shown(3).Index, Total As Integer = Shown(6).Index
-                Assert.Equal({"Kitchen fit-out 4500", "Tool supply 2025 12000"}, Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(R) R.Cells(Name).FormattedValue & " " & R.Cells(Total).FormattedValue).OrderBy(Function(T) T).ToArray())
+                ' name, contact, company, stage and total of each row (the sample opportunities have no record manager)
+                Dim Cells As Integer() = {3, 0, 1, 4, 6}
+                Assert.Equal({"Kitchen fit-out|Pat Nguyen|Blue Harbor Foods|Qualified|4500", "Tool supply 2025|Lee Carter|Blue Harbor Foods|Proposal|12000"},
+                             Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(R) String.Join("|", Cells.Select(Function(C) R.Cells(Shown(C).Index).FormattedValue))).OrderBy(Function(T) T).ToArray())
             End Using
         Finally
             App.Close()
