@@ -153,7 +153,7 @@ Partial Public Class usrViewGeneric
 
             Select Case HostTableName
 
-                Case ACTTableName.Histories
+                Case ACTTableName.Histories, ACTTableName.tHistory
 
                     Dim finalHistoryFieldDescriptor As HistoryFieldDescriptor = Classes.Histories.GetHistoryFieldDescriptorByANY(CurrentDateFieldName, Me.HostFramework)
                     Dim EntityViewHistoryName As String = String.Empty
@@ -166,7 +166,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             EntityViewHistoryName = Me.EntityName
 
@@ -183,7 +183,7 @@ Partial Public Class usrViewGeneric
 
                     End Select
 
-                Case ACTTableName.Notes
+                Case ACTTableName.Notes, ACTTableName.tNote
 
                     Dim finalNoteFieldDescriptor As NoteFieldDescriptor = Classes.Notes.GetNoteFieldDescriptorByANY(CurrentDateFieldName, Me.HostFramework)
                     Dim EntityViewNoteName As String = String.Empty
@@ -194,7 +194,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             EntityViewNoteName = Me.EntityName
 
@@ -219,7 +219,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             EntityViewContactName = Me.EntityName
 
@@ -250,7 +250,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             EntityViewCompanyName = Me.EntityName
 
@@ -273,7 +273,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity  'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2  'MutableEntities
 
                             EntityViewGroupName = Me.EntityName
 
@@ -293,7 +293,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             ' 1753-01-01 and 9999-01-01 mark an open end of the range. The checks
                             ' are exact string matches, so they only fire when the dates were
@@ -328,7 +328,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             ' Opportunities have no open-end handling, so the sentinel dates are
                             ' sent as they are.
@@ -358,7 +358,7 @@ Partial Public Class usrViewGeneric
 
                             Throw New Exception("GetDateWhereStringFromUI: ACTOLEDB1 -Not supported at this time.")
 
-                        Case EntityDataMode.MutableEntity 'MutableEntities
+                        Case EntityDataMode.MutableEntity, EntityDataMode.ACTOLEDB2 'MutableEntities
 
                             EntityViewCustomEntitiesItemName = Me.EntityName
 

@@ -207,6 +207,8 @@ Partial Public Class ImpactforACT
         ' Contact, group and company lists load their data at creation. The calendar, task and
         ' opportunity views do not refresh here.
         usrViewContactList.RefreshList(True)
+        ' as 035's plug-in: the saved date range is set and the Date Range panel's choice refreshes the list
+        usrViewContactList.RefreshFirstTime()
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewContactList")
@@ -227,6 +229,7 @@ Partial Public Class ImpactforACT
         usrViewGroupList.Name = "usrViewGroupList"
         usrViewGroupList.Dock = System.Windows.Forms.DockStyle.Fill
         usrViewGroupList.RefreshList(True)
+        usrViewGroupList.RefreshFirstTime()
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewGroupList")
@@ -247,6 +250,7 @@ Partial Public Class ImpactforACT
         usrViewCompanyList.Name = "usrViewCompanyList"
         usrViewCompanyList.Dock = System.Windows.Forms.DockStyle.Fill
         usrViewCompanyList.RefreshList(True)
+        usrViewCompanyList.RefreshFirstTime()
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewCompanyList")

@@ -39,6 +39,24 @@ Public Class ContactListFiltersTests
     End Sub
 
     ''' <summary>
+    ''' In the Demo mode, on a data file with a contact, a company and a group created today: Today picked in the Date
+    ''' Range panel of the contact, company and group lists lists only that record (the sample ones were created in 2024),
+    ''' All Dates all of them.
+    ''' </summary>
+    <Fact>
+    Public Sub ListsDateRangeTodayListsRecordsCreatedToday()
+        Dim Data As String = Host.SampleCopy()
+        Dim File As XElement = XElement.Load(Data)
+        Dim Created As New XElement("Created", Date.Today.AddHours(9).ToString("s"))
+        File.Elements("Contact").Last().AddAfterSelf(New XElement("Contact", New XElement("ID", Guid.NewGuid()), New XElement("FullName", "Jo Today"), Created))
+        File.Elements("Company").Last().AddAfterSelf(New XElement("Company", New XElement("ID", Guid.NewGuid()), New XElement("Name", "Today Traders"), Created))
+        File.Elements("Group").Last().AddAfterSelf(New XElement("Group", New XElement("ID", Guid.NewGuid()), New XElement("Name", "New Today"), Created))
+        File.Save(Data)
+        Assert.Equal({"ContactList Today:Jo Today", "ContactList All Dates:6", "CompanyList Today:Today Traders", "CompanyList All Dates:3",
+                      "GroupList Today:New Today", "GroupList All Dates:3"}, Run("today", Data))
+    End Sub
+
+    ''' <summary>
     ''' In the Demo mode, with the enhanced activity tab on: Lee Carter's row selected in the contact list makes him the
     ''' host's current contact, and the contact detail's Activities tab lists his open activity (his cleared one stays out).
     ''' </summary>
@@ -102,7 +120,29 @@ Public Class ListHand
     Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
         Host.Pump(1500)
         Dim Contacts As Boolean = Job = "contacts" OrElse Job = "cities" OrElse Job = "lee"
-        FindPlugin(App, If(Contacts OrElse Job = "tasks", "Demo", "Full"))
+        FindPlugin(App, If(Contacts OrElse Job = "tasks" OrElse Job = "today", "Demo", "Full"))
+        If Job = "today" Then
+            ' each list shown, each range picked in its Date Range panel's grid (the panel's handler refreshes the list)
+            Invoke("AddhandlersToolkit")
+            Dim Noted As New List(Of String)
+            For Each L In {Tuple.Create(Of Action, String, String)(AddressOf App.UIContactManager.ShowListView, "ContactList", "CONTACT Contact"),
+                           Tuple.Create(Of Action, String, String)(AddressOf App.UICompanyManager.ShowListView, "CompanyList", "COMPANY COMPANY"),
+                           Tuple.Create(Of Action, String, String)(AddressOf App.UIGroupManager.ShowListView, "GroupList", "GROUP GROUP_NAME")}
+                Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Act.UI.I" & L.Item2 & "View")
+                L.Item1.Invoke()
+                Host.Pump(500)
+                Dim View As Control = Host.Find(App, "usrView" & L.Item2)
+                Dim Ranges As Janus.Windows.GridEX.GridEX = CType(Host.Find(View, "GridEX_DateRange"), Janus.Windows.GridEX.GridEX)
+                For Each Range As String In {"Today", "All Dates"}
+                    Ranges.Row = Enumerable.Range(0, Ranges.RowCount).First(Function(I) CStr(Ranges.GetRow(I).DataRow.Key) = Range)
+                    Host.Pump(500)
+                    Dim Rows As DataRow() = CType(CType(Host.Find(View, "GridEX"), Janus.Windows.GridEX.GridEX).DataSource, DataTable).Rows.Cast(Of DataRow)().ToArray()
+                    Noted.Add(L.Item2 & " " & Range & ":" & If(Range = "Today", String.Join(",", Rows.Select(Function(R) CStr(R(L.Item3)))), CStr(Rows.Length)))
+                Next
+            Next
+            Texts = Noted.ToArray()
+            Return
+        End If
         If Job = "tasks" Then
             Invoke("AddhandlersToolkit")
             Switch(Value("Preferences"), Value("Preferences").CurrentDatabaseName & ".MasterSwitch.Act.UI.ITaskView")
