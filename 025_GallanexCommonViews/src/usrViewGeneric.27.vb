@@ -245,19 +245,19 @@ Partial Public Class usrViewGeneric
                 ' groups and opportunities take the contacts of the first record built from the
                 ' current row. Any other table passes Nothing for the contacts.
                 Select Case HostTableName
-                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Contacts
+                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Contacts, Gallanex.Common.Classes.ACTData.ACTTableName.Contact
                         oContacts = Gallanex.Common.Classes.Contacts.GetContactListBySelectedGridItems(HostFramework, usrGridExGeneric.GridEX)
-                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Companies
+                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Companies, Gallanex.Common.Classes.ACTData.ACTTableName.Company
                         Dim oCompanies As Act.Framework.Companies.CompanyList = GetCompanyList(usrGridExGeneric.GridEX.GetRow)
                         If oCompanies.Count > 0 Then
                             oContacts = oCompanies(0).GetContacts(Nothing)
                         End If
-                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Groups
+                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Groups, Gallanex.Common.Classes.ACTData.ACTTableName.Group
                         Dim oGroups As Act.Framework.Groups.GroupList = GetGroupList(usrGridExGeneric.GridEX.GetRow)
                         If oGroups.Count > 0 Then
                             oContacts = oGroups(0).GetContacts(Nothing)
                         End If
-                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities
+                    Case Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities, Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity
                         Dim oOpportunities As Act.Framework.Opportunities.OpportunityList = GetOpportunityList(usrGridExGeneric.GridEX.GetRow)
                         If oOpportunities.Count > 0 Then
                             oContacts = oOpportunities(0).GetContacts(Nothing)
@@ -338,13 +338,13 @@ Partial Public Class usrViewGeneric
             Dim blnReturnOnlyChildContacts As Boolean = False
 
             Select Case HostTableName
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.Contacts
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.Contacts, Gallanex.Common.Classes.ACTData.ACTTableName.Contact
                     oCurrentRecordsContacts = GetContactListSelected(True)
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.Companies
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.Companies, Gallanex.Common.Classes.ACTData.ACTTableName.Company
                     oCurrentRecordsContacts = Gallanex.Common.Classes.Companies.GetContacts(Me.HostFramework, Me.GetCompanyListSelected(blnMultipleSelectionAllowed), blnReturnOnlyChildContacts)
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.Groups
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.Groups, Gallanex.Common.Classes.ACTData.ACTTableName.Group
                     oCurrentRecordsContacts = Gallanex.Common.Classes.Groups.GetContacts(Me.HostFramework, Me.GetGroupListSelected(blnMultipleSelectionAllowed), blnReturnOnlyChildContacts)
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities, Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity
                     oCurrentRecordsContacts = Gallanex.Common.Classes.Opportunities.GetContacts(Me.HostFramework, Me.GetOpportunityListSelected(blnMultipleSelectionAllowed), blnReturnOnlyChildContacts)
                 Case Gallanex.Common.Classes.ACTData.ACTTableName.Activities
                     oCurrentRecordsContacts = Gallanex.Common.Classes.Activities.GetContacts(Me.HostFramework, Me.GetActivityListSelected(blnMultipleSelectionAllowed), blnReturnOnlyChildContacts)
