@@ -206,9 +206,9 @@ Partial Public Class ImpactforACT
         usrViewContactList.Dock = System.Windows.Forms.DockStyle.Fill
         ' Contact, group and company lists load their data at creation. The calendar, task and
         ' opportunity views do not refresh here.
-        usrViewContactList.RefreshList(True)
-        ' as 035's plug-in: the saved date range is set and the Date Range panel's choice refreshes the list
+        ' as 035's plug-in, before the first refresh: the saved date range is set and the Date Range panel's choice refreshes the list
         usrViewContactList.RefreshFirstTime()
+        usrViewContactList.RefreshList(True)
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewContactList")
@@ -228,8 +228,8 @@ Partial Public Class ImpactforACT
                            ACTData.ACTTableName.GROUP, "Group", Preferences, True, String.Empty, String.Empty, String.Empty)
         usrViewGroupList.Name = "usrViewGroupList"
         usrViewGroupList.Dock = System.Windows.Forms.DockStyle.Fill
-        usrViewGroupList.RefreshList(True)
         usrViewGroupList.RefreshFirstTime()
+        usrViewGroupList.RefreshList(True)
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewGroupList")
@@ -249,8 +249,8 @@ Partial Public Class ImpactforACT
                                   ACTData.ACTTableName.COMPANY, "Company", Preferences, True, String.Empty, String.Empty, String.Empty)
         usrViewCompanyList.Name = "usrViewCompanyList"
         usrViewCompanyList.Dock = System.Windows.Forms.DockStyle.Fill
-        usrViewCompanyList.RefreshList(True)
         usrViewCompanyList.RefreshFirstTime()
+        usrViewCompanyList.RefreshList(True)
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "CreateCustomViewCompanyList")
