@@ -28,7 +28,8 @@ Public Class DashboardComponentCLP
 
     Dim ACTApp As ActApplication = Act.UI.ActApplication.Instance
 
-    Private usrViewContactList As usrGridExGeneric
+    ' The contact list view (the plug-in's usrViewContactList), not only its grid: a usrGridExGeneric lists nothing by itself.
+    Private usrViewContactList As usrViewGeneric
 
 #Region " COnstructors etc"
 
@@ -104,7 +105,9 @@ Public Class DashboardComponentCLP
             ' AndAlso stops at a Nothing framework, so IsLoggedOn is read only when one is
             ' attached.
             If FrameworkComponent.Framework IsNot Nothing AndAlso FrameworkComponent.Framework.IsLoggedOn Then
-
+                ' as the plug-in's contact list: the saved date range set, then the list loaded
+                usrViewContactList.RefreshFirstTime()
+                usrViewContactList.RefreshList(True)
             End If
 
         Catch

@@ -1,3 +1,6 @@
+Imports Gallanex.Common.Views
+Imports Gallanex.Common.Utilities.GallanexEnumorators
+
 Partial Class DashboardComponentOLP
     Inherits Act.Framework.ComponentModel.Core.Dashboard.BaseComponent
 
@@ -26,6 +29,14 @@ Partial Class DashboardComponentOLP
         Me.ShowFooter = True
         Me.Controls.SetChildIndex(Me.Button1, 0)
         Me.ResumeLayout(False)
+
+        ' The opportunity list the component refreshes and filters, made as the task list component makes its list (nothing
+        ' made it: the component showed an empty frame).
+        Me.UsrViewOpportunityList = New UsrViewOpportunityList(ACTApp, ACTApp.ActFramework, EntityViewMode.Dashboard, EntityTabMode.Grid)
+        Me.Controls.Add(UsrViewOpportunityList)
+        UsrViewOpportunityList.Visible = True
+        UsrViewOpportunityList.Dock = DockStyle.Fill
+        UsrViewOpportunityList.BringToFront()
 
     End Sub
 
