@@ -159,6 +159,14 @@ Partial Public Class UsrViewTaskList
 							AddHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
 					End Select
 
+				Case GallanexEnumorators.EntityViewMode.TaskList
+					' The plug-in's contact detail Activities tab (TaskList/ContactDetails, listed as
+					' EntityTabCopy/Contacts) follows the host's current contact as People does above.
+					If EntityTabMode = GallanexEnumorators.EntityTabMode.ContactDetails Then
+						RemoveHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
+						AddHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
+					End If
+
 				Case GallanexEnumorators.EntityViewMode.ViewAndLink
 					' The plug-in's task list opens its filter panels, which this designer closes
 					' (024's leaves them open).
@@ -402,7 +410,7 @@ Partial Public Class UsrViewTaskList
 
 		Me.HostApplication = HostApplication
 		Me.HostFramework = HostFramework
-		' The tab mode must be set before the view mode. In View_full the view-mode setter reads
+		' The tab mode must be set before the view mode. In View_full and TaskList the view-mode setter reads
 		' EntityTabMode to choose which host event to hook.
 		Me.EntityTabMode = CType(EntityTabMode, GallanexEnumorators.EntityTabMode)
 		Me.EntityViewMode = CType(EntityViewMode, GallanexEnumorators.EntityViewMode)
