@@ -95,6 +95,12 @@ Public Class DashboardBaseGallanex
                 Case ComponentStyle.Guage, ComponentStyle.Gauge : RefreshguageLayout()
             End Select
             If ComponentStyle = ComponentStyle.Chart Then Charts.AddDefaultSeries(usrDashboard.ChartControl1, TableName)
+            ' A pivot with no saved layout gets the table's default fields in place of its designer's unnamed ones, as the
+            ' views' pivot (usrPivotGeneric.LoadLayout) and the dashboard designer give them.
+            If ComponentStyle = ComponentStyle.Pivot AndAlso Not IO.File.Exists(_Preferences.PivotConfigurationFilename) Then
+                usrDashboard.PivotGridControl1.Fields.Clear()
+                Pivot.AddDefaultSeries(usrDashboard.PivotGridControl1, TableName)
+            End If
             RefreshData()
         Catch ex As Exception
             LogError.Write(ex, "DashboardBaseGallanex:InitializeDashboard")

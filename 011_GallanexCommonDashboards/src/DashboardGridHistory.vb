@@ -15,7 +15,7 @@ Public Class DashboardGridHistory
         ' Assigned before InitializeComponent, so table and style are already in place when it
         ' runs.
         TableName = "HISTORY"
-        ComponentStyle = GallanexEnumorators.ComponentStyle.None
+        ComponentStyle = GallanexEnumorators.ComponentStyle.Grid
         InitializeComponent(True)
     End Sub
 

@@ -15,7 +15,7 @@ Public Class DashboardGridOpportunity
         ' Assigned before InitializeComponent, so table and style are already in place when it
         ' runs.
         TableName = "OPPORTUNITY"
-        ComponentStyle = GallanexEnumorators.ComponentStyle.None
+        ComponentStyle = GallanexEnumorators.ComponentStyle.Grid
         InitializeComponent(True)
     End Sub
 

@@ -69,7 +69,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default
@@ -88,7 +88,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default
@@ -106,7 +106,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default
@@ -125,7 +125,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default
@@ -144,7 +144,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default
@@ -163,7 +163,7 @@ Public Class Pivot
                         PivotGridField.GroupInterval = PivotGroupInterval.DateMonth
                         PivotControl.Fields.Add(PivotGridField)
 
-                        PivotGridField = New PivotGridField(TableName.ToUpper & TableName.ToUpper & "ID", PivotArea.DataArea)
+                        PivotGridField = New PivotGridField(TableName.ToUpper & " " & TableName.ToUpper & "ID", PivotArea.DataArea)
                         PivotGridField.Caption = TableName.ToUpper & " ID"
                         PivotGridField.SummaryType = PivotSummaryType.Count
                         PivotGridField.GroupInterval = PivotGroupInterval.Default

@@ -70,6 +70,7 @@ Partial Public Class usrDashboardGeneric
         Me.PivotGridField1 = New DevExpress.XtraPivotGrid.PivotGridField
         Me.PivotGridField3 = New DevExpress.XtraPivotGrid.PivotGridField
         Me.GuageControl1 = New DevExpress.XtraGauges.Win.GaugeControl
+        Me.GridEX1 = New Janus.Windows.GridEX.GridEX
         Me.CircularGauge1 = New DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge
         Me.ArcScaleBackgroundLayerComponent1 = New DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent
         Me.ArcScaleComponent1 = New DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleComponent
@@ -86,6 +87,7 @@ Partial Public Class usrDashboardGeneric
         CType(Me.TopRebarDashGeneric, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TopRebarDashGeneric.SuspendLayout()
         CType(Me.PivotGridControl1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.CircularGauge1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ArcScaleBackgroundLayerComponent1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.ArcScaleComponent1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -465,6 +467,14 @@ Partial Public Class usrDashboardGeneric
         Me.GuageControl1.TabIndex = 33
         Me.GuageControl1.Visible = False
         '
+        'GridEX1 (the list components' grid, which usrDashboardGeneric's code names and no version of this designer held)
+        '
+        Me.GridEX1.Location = New System.Drawing.Point(2, 51)
+        Me.GridEX1.Name = "GridEX1"
+        Me.GridEX1.Size = New System.Drawing.Size(265, 200)
+        Me.GridEX1.TabIndex = 34
+        Me.GridEX1.Visible = False
+        '
         'CircularGauge1
         '
         Me.CircularGauge1.BackgroundLayers.AddRange(New DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent() {Me.ArcScaleBackgroundLayerComponent1})
@@ -520,6 +530,7 @@ Partial Public Class usrDashboardGeneric
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.GridEX1)
         Me.Controls.Add(Me.GuageControl1)
         Me.Controls.Add(Me.PivotGridControl1)
         Me.Controls.Add(Me.ChartControl1)
@@ -537,6 +548,7 @@ Partial Public Class usrDashboardGeneric
         CType(Me.TopRebarDashGeneric, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TopRebarDashGeneric.ResumeLayout(False)
         CType(Me.PivotGridControl1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridEX1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.CircularGauge1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ArcScaleBackgroundLayerComponent1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ArcScaleComponent1, System.ComponentModel.ISupportInitialize).EndInit()
@@ -593,5 +605,6 @@ Partial Public Class usrDashboardGeneric
     Private WithEvents ArcScaleEffectLayerComponent1 As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleEffectLayerComponent
     Private WithEvents ArcScaleNeedleComponent1 As DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent
     Friend WithEvents PivotGridField3 As DevExpress.XtraPivotGrid.PivotGridField
+    Friend WithEvents GridEX1 As Janus.Windows.GridEX.GridEX
 
 End Class

@@ -58,6 +58,8 @@ Public Class usrDashboardGeneric
                     ChartControl1.DataSource = value
                 Case ComponentStyle.Pivot
                     PivotGridControl1.DataSource = value
+                Case ComponentStyle.Grid
+                    GridEX1.SetDataBinding(value, "")
                 Case ComponentStyle.Guage
                 Case ComponentStyle.None
             End Select
@@ -213,6 +215,9 @@ Public Class usrDashboardGeneric
                 If System.IO.File.Exists(Me.LayoutFilename) Then
                     Me.GuageControl1.RestoreLayoutFromXml(Me.LayoutFilename)
                 End If
+            Case ComponentStyle.Grid
+                Me.GridEX1.Dock = DockStyle.Fill
+                Me.GridEX1.Visible = True
             Case ComponentStyle.None
         End Select
     End Sub
@@ -545,7 +550,7 @@ Public Class usrDashboardGeneric
 #End Region
 
 #Region "Gridex"
-    Private Sub GridEX1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GridEX1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX1.DoubleClick
         Try
             If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Administrator Then DashboardDesign()
         Catch ex As Exception

@@ -83,9 +83,9 @@ namespace OleDbProviders
         }
 
         private static readonly System.Text.RegularExpressions.Regex UsDate = new System.Text.RegularExpressions.Regex(
-            @"^'\d{1,2}/\d{1,2}/\d{4}( \d{1,2}:\d{2}(:\d{2})?( ?[AP]M)?)?'$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+            @"^'(\d{1,2}/\d{1,2}/\d{4}|\d{4}/\d{1,2}/\d{1,2})( \d{1,2}:\d{2}(:\d{2})?( ?[AP]M)?)?'$", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
 
-        /// <summary>A date literal SQL Server reads as a date (m/d/yyyy [time]) in the form the database holds dates in.</summary>
+        /// <summary>A date literal SQL Server reads as a date (m/d/yyyy or yyyy/m/d [time]) in the form the database holds dates in.</summary>
         private static string DateLiteral(string literal)
         {
             DateTime d;

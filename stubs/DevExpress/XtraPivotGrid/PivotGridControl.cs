@@ -1,12 +1,124 @@
 // Stands in for DevExpress.XtraPivotGrid.PivotGridControl (outside code that can't be had): the type that the project's declarations name.
+// It shows its pivot as a read-only table: a row for each combination of the row-area fields' values, a column for each
+// combination of the column-area fields' values (dates of a DateMonth field by month) and each data field, its cells the
+// data fields' summaries of the records there, with grand totals.
 namespace DevExpress.XtraPivotGrid
 {
     public class PivotGridControl : System.Windows.Forms.Control, System.ComponentModel.ISupportInitialize
     {
         public PivotGridControl() { Fields = new PivotGridFieldCollection(); }
 
-        /// <summary>The data the pivot summarises (a DataSet, DataTable or list); kept as set.</summary>
-        public object DataSource { get; set; }
+        /// <summary>The data the pivot summarises (a DataSet, DataTable or list); kept as set, and shown.</summary>
+        public object DataSource
+        {
+            get { return dataSource; }
+            set { dataSource = value; ShowPivot(); }
+        }
+        private object dataSource;
+
+        /// <summary>Shows the pivot anew (its fields may have changed) and redraws it.</summary>
+        public override void Refresh() { ShowPivot(); base.Refresh(); }
+
+        private System.Windows.Forms.DataGridView cells;
+
+        // The pivot of the data source's records over the fields, as a table in the grid the control shows.
+        private void ShowPivot()
+        {
+            if (cells == null)
+            {
+                cells = new System.Windows.Forms.DataGridView { Name = "cells", Dock = System.Windows.Forms.DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false, AllowUserToDeleteRows = false, RowHeadersVisible = false, BackgroundColor = System.Drawing.SystemColors.Window };
+                Controls.Add(cells);
+            }
+            System.Data.DataTable table = DataTable();
+            var rowFields = GetFieldsByArea(PivotArea.RowArea);
+            var columnFields = GetFieldsByArea(PivotArea.ColumnArea);
+            var dataFields = GetFieldsByArea(PivotArea.DataArea);
+            var records = new System.Collections.Generic.List<System.Data.DataRow>();
+            if (table != null) foreach (System.Data.DataRow r in table.Rows) records.Add(r);
+            var rowKeys = Keys(records, rowFields);
+            var columnKeys = Keys(records, columnFields);
+            var shown = new System.Data.DataTable("Pivot");
+            foreach (PivotGridField f in rowFields) shown.Columns.Add(f.Caption ?? f.FieldName);
+            foreach (string[] column in columnKeys.Values)
+                foreach (PivotGridField d in dataFields)
+                    shown.Columns.Add(UniqueName(shown, string.Join(" | ", columnFields.Count == 0 || dataFields.Count > 1 ? new System.Collections.Generic.List<string>(column) { d.Caption ?? d.FieldName }.ToArray() : column)));
+            if (columnFields.Count > 0)
+                foreach (PivotGridField d in dataFields) shown.Columns.Add(UniqueName(shown, "Grand Total" + (dataFields.Count > 1 ? " | " + (d.Caption ?? d.FieldName) : "")));
+            var lines = new System.Collections.Generic.List<string>(rowKeys.Keys);
+            if (rowFields.Count > 0) lines.Add(null);
+            foreach (string line in lines)
+            {
+                var inRow = line == null ? records : records.FindAll(r => Key(r, rowFields) == line);
+                var values = new System.Collections.Generic.List<object>();
+                for (int i = 0; i < rowFields.Count; i++) values.Add(line == null ? (i == 0 ? "Grand Total" : "") : rowKeys[line][i]);
+                foreach (string column in columnKeys.Keys)
+                    foreach (PivotGridField d in dataFields) values.Add(Summary(inRow.FindAll(r => Key(r, columnFields) == column), d));
+                if (columnFields.Count > 0)
+                    foreach (PivotGridField d in dataFields) values.Add(Summary(inRow, d));
+                shown.Rows.Add(values.ToArray());
+            }
+            cells.DataSource = shown;
+        }
+
+        // The distinct combinations of the fields' shown values in the records, in the order of their values.
+        private static System.Collections.Generic.SortedDictionary<string, string[]> Keys(System.Collections.Generic.List<System.Data.DataRow> records, System.Collections.Generic.List<PivotGridField> fields)
+        {
+            var keys = new System.Collections.Generic.SortedDictionary<string, string[]>(System.StringComparer.Ordinal);
+            foreach (System.Data.DataRow r in records)
+            {
+                string key = Key(r, fields);
+                if (!keys.ContainsKey(key)) keys[key] = fields.ConvertAll(f => Shown(r, f)).ToArray();
+            }
+            if (keys.Count == 0 && fields.Count == 0) keys[""] = new string[0];
+            return keys;
+        }
+
+        // A sortable key of the record's values of the fields (a date by its month where the field groups by month).
+        private static string Key(System.Data.DataRow r, System.Collections.Generic.List<PivotGridField> fields)
+        {
+            return string.Join("\u0001", fields.ConvertAll(f =>
+            {
+                object v = Value(r, f);
+                if (v is System.DateTime) return f.GroupInterval == PivotGroupInterval.DateMonth ? ((System.DateTime)v).Month.ToString("00") : ((System.DateTime)v).ToString("s");
+                if (System.Convert.GetTypeCode(v) >= System.TypeCode.SByte && System.Convert.GetTypeCode(v) <= System.TypeCode.Decimal) return System.Convert.ToDecimal(v).ToString("0000000000000000.########", System.Globalization.CultureInfo.InvariantCulture);
+                return System.Convert.ToString(v);
+            }).ToArray());
+        }
+
+        // The record's value of a field as the pivot shows it (a month's name where the field groups dates by month).
+        private static string Shown(System.Data.DataRow r, PivotGridField f)
+        {
+            object v = Value(r, f);
+            if (v is System.DateTime && f.GroupInterval == PivotGroupInterval.DateMonth) return ((System.DateTime)v).ToString("MMMM");
+            return System.Convert.ToString(v);
+        }
+
+        private static object Value(System.Data.DataRow r, PivotGridField f)
+        {
+            if (f.FieldName == null || !r.Table.Columns.Contains(f.FieldName) || r.IsNull(f.FieldName)) return null;
+            object v = r[f.FieldName];
+            System.DateTime d;
+            if (v is string && f.GroupInterval == PivotGroupInterval.DateMonth && System.DateTime.TryParse((string)v, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, out d)) return d;
+            return v;
+        }
+
+        // The field's summary of the records: the number of their values, or their sum; nothing where they have no value.
+        private static object Summary(System.Collections.Generic.List<System.Data.DataRow> records, PivotGridField f)
+        {
+            var values = records.ConvertAll(r => Value(r, f)).FindAll(v => v != null);
+            if (values.Count == 0) return null;
+            if (f.SummaryType == DevExpress.Data.PivotGrid.PivotSummaryType.Count) return values.Count;
+            decimal sum = 0;
+            foreach (object v in values) { decimal n; if (decimal.TryParse(System.Convert.ToString(v, System.Globalization.CultureInfo.InvariantCulture), System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.InvariantCulture, out n)) sum += n; }
+            return sum;
+        }
+
+        private static string UniqueName(System.Data.DataTable table, string name)
+        {
+            string unique = name == "" ? " " : name;
+            for (int i = 2; table.Columns.Contains(unique); i++) unique = name + " (" + i + ")";
+            return unique;
+        }
 
         /// <summary>Raised to let the code draw a row or column header cell itself.</summary>
         public event System.EventHandler<PivotCustomDrawFieldValueEventArgs> CustomDrawFieldValue;
@@ -19,6 +131,7 @@ namespace DevExpress.XtraPivotGrid
         {
             if (field == null || field.Area == area) return;
             field.Area = area;
+            ShowPivot();
             FieldAreaChanged?.Invoke(this, new PivotFieldEventArgs(field));
         }
 
@@ -176,6 +289,7 @@ namespace DevExpress.XtraPivotGrid
                 f.AreaIndex = (int)e.Attribute("AreaIndex");
                 f.Caption = (string)e.Attribute("Caption");
             }
+            ShowPivot();
         }
     }
 }
