@@ -106,9 +106,13 @@ Public Class DashboardComponentCVP
         Try
 
             ' OrElse stops at the first true test, so each member is read only when the one before
-            ' it is set. A failed refresh is discarded.
-            If FrameworkComponent Is Nothing OrElse FrameworkComponent.Framework Is Nothing OrElse Not FrameworkComponent.Framework.IsLoggedOn Then
+            ' it is set. A failed refresh is discarded. (It refreshed only while logged off, when the
+            ' calendar's refresh loads nothing: it refreshes once logged on, as the task list's does.)
+            If FrameworkComponent Is Nothing OrElse FrameworkComponent.Framework Is Nothing OrElse FrameworkComponent.Framework.IsLoggedOn Then
 
+                ' Made once the host is logged on, the calendar missed the AfterLogon that loads its
+                ' preferences and filter panels: run as the plug-in runs it for the calendar it makes.
+                UsrViewCalendarDashBoard.HostApplicationAfterLogon()
                 UsrViewCalendarDashBoard.RefreshCalendar()
 
             End If

@@ -236,9 +236,9 @@ Partial Public Class UsrViewTaskList
 					End Select
 
 
-				Case EntityViewMode.DateSearch, EntityViewMode.FullSearch, EntityViewMode.CustomEntityScheduler, EntityViewMode.dash_tl_Callback, EntityViewMode.ViewAndLink
+				Case EntityViewMode.DateSearch, EntityViewMode.FullSearch, EntityViewMode.CustomEntityScheduler, EntityViewMode.dash_tl_Callback, EntityViewMode.ViewAndLink, EntityViewMode.Dashboard
 
-					'--DateSearch, FullSearch
+					'--DateSearch, FullSearch (Dashboard: the dashboard's task list, 010's, listed as dash_tl_Callback)
 					ActivityList = Me.GetActivities()
 
 
