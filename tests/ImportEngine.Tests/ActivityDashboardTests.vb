@@ -7,8 +7,8 @@ Imports Gallanex.Common.Views
 ''' <summary>
 ''' The activity components of the host's dashboard view (010's), placed from its toolbox as the host places them (made,
 ''' then their FrameworkDashboardComponent connected), on a data file with one more call of Alex Reed's, today 09:00-09:30
-''' with Lee Carter. ActHost.exe runs in an application domain of its own, as at a start (the task list and calendar read
-''' the program's version, that of the entry assembly, which xunit's domain has not).
+''' with Lee Carter. ActHost.exe's start runs them (the task list and calendar read the program's version, that of the
+''' entry assembly, which xunit's domain has not before).
 ''' </summary>
 Public Class ActivityDashboardTests
 
@@ -20,19 +20,12 @@ Public Class ActivityDashboardTests
             New XElement("IsCleared", False), New XElement("IsTimeless", False), New XElement("OrganizerID", "00000000-0000-0000-0001-000000000001"),
             New XElement("ContactIDs", "00000000-0000-0000-0002-000000000004"), New XElement("RecurCount", 1)))
         File.Save(Data)
-        Dim Domain As AppDomain = AppDomain.CreateDomain("ActHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim Hand As DashboardHand = CType(Domain.CreateInstanceAndUnwrap(GetType(DashboardHand).Assembly.FullName, GetType(DashboardHand).FullName), DashboardHand)
-            Hand.Arm(Name)
-            Dim Program As New Threading.Thread(Sub() Domain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Data, "Alex Reed"}))
-            Program.SetApartmentState(Threading.ApartmentState.STA)
-            Program.Start()
-            Assert.True(Program.Join(90000), "the host did not close")
-            Assert.Null(Hand.Failure)
-            Return Hand.Texts
-        Finally
-            AppDomain.Unload(Domain)
-        End Try
+        ' ActHost.exe's start run here, on the test's thread, until the hand has used it and closed it
+        Dim Hand As New DashboardHand
+        Hand.Arm(Name)
+        AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ActHost.exe"), {Data, "Alex Reed"})
+        Assert.Null(Hand.Failure)
+        Return Hand.Texts
     End Function
 
     ''' <summary>
@@ -55,9 +48,8 @@ Public Class ActivityDashboardTests
 
 End Class
 
-''' <summary>A user's hand in the host's domain: once it is logged on, View › Dashboard, the component picked in its toolbox.</summary>
+''' <summary>A user's hand on the host: once it is logged on, View › Dashboard, the component picked in its toolbox.</summary>
 Public Class DashboardHand
-    Inherits MarshalByRefObject
 
     Public Texts As String()
     Public Failure As String
