@@ -247,12 +247,12 @@ Partial Class usrViewGeneric
                         PreferencesEntity.SetValue(EntityName & ".Filter.CurrentDateField", "CREATE_DATE")
                     End If
 
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.History
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.History, Gallanex.Common.Classes.ACTData.ACTTableName.tHistory
                     If PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField") = String.Empty Then
                         PreferencesEntity.SetValue(EntityName & ".Filter.CurrentDateField", "START_DATE_TIME")
                     End If
 
-                Case Gallanex.Common.Classes.ACTData.ACTTableName.Notes
+                Case Gallanex.Common.Classes.ACTData.ACTTableName.Notes, Gallanex.Common.Classes.ACTData.ACTTableName.tNote
                     If PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField") = String.Empty Then
                         PreferencesEntity.SetValue(EntityName & ".Filter.CurrentDateField", "NOTE_DATE")
                     End If

@@ -338,13 +338,15 @@ Partial Public Class usrViewGeneric
                         Next
 
                     ' Attachments and notes use fixed date columns. Only their third entry
-                    ' differs: START_DATE_TIME for attachments, NOTE_DATE for notes.
-                    Case ACTTableName.Attachments
+                    ' differs: START_DATE_TIME for attachments, NOTE_DATE for notes. The plug-in's
+                    ' history list (tHistory) has an attachment's dates (it reached the custom-table
+                    ' case below, with no entity manager).
+                    Case ACTTableName.Attachments, ACTTableName.tHistory
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("CREATE_DATE", "Created Date"))
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("EDIT_DATE", "Edit Date"))
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("START_DATE_TIME", "Start Date"))
 
-                    Case ACTTableName.Notes
+                    Case ACTTableName.Notes, ACTTableName.tNote
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("CREATE_DATE", "Created Date"))
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("EDIT_DATE", "Edit Date"))
                         cboFilterDateRange.Items.Add(New Utilities.Objects.ObjectNamed("NOTE_DATE", "Note Date"))

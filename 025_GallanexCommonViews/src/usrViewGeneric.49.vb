@@ -277,11 +277,11 @@ Partial Public Class usrViewGeneric
             End If
 
             ' In System view mode the list is never refreshed here. Custom, History and Note lists
-            ' refresh whatever view the host shows. The other tables refresh only when the host's
-            ' current view matches their table, with the host handlers removed during the refresh
-            ' and added back after it.
+            ' (also under the plug-in's names tHistory/tNote) refresh whatever view the host shows.
+            ' The other tables refresh only when the host's current view matches their table, with
+            ' the host handlers removed during the refresh and added back after it.
             If Not EntityViewMode = Utilities.GallanexEnumorators.EntityViewMode.System Then
-                If HostTableName = ACTData.ACTTableName.Custom Or HostTableName = ACTData.ACTTableName.History Or HostTableName = ACTData.ACTTableName.Note Then
+                If HostTableName = ACTData.ACTTableName.Custom Or HostTableName = ACTData.ACTTableName.History Or HostTableName = ACTData.ACTTableName.Note Or HostTableName = ACTData.ACTTableName.tHistory Or HostTableName = ACTData.ACTTableName.tNote Then
                     RefreshList()
                 Else
                     Select Case HostApplication.CurrentViewName

@@ -65,7 +65,7 @@ Partial Public Class usrViewGeneric
                         Throw New Exception("GetSQLWhereStringfromFilterPanels: ACTOLEDB1 -Not supported at this time.")
                     Case GallanexEnumorators.EntityDataMode.ACTOLEDB2
                         Select Case HostTableName
-                            Case ACTTableName.Notes, ACTTableName.History
+                            Case ACTTableName.Notes, ACTTableName.History, ACTTableName.tNote, ACTTableName.tHistory
                                 If PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".Show.Private") = "TRUE" Then
                                     'Do Nothing
                                 Else
@@ -361,7 +361,7 @@ Partial Public Class usrViewGeneric
                         End If
                         oFieldDataType = cfd.ACTFieldType
                     End If
-                Case ACTTableName.Notes
+                Case ACTTableName.Notes, ACTTableName.tNote
                     ' Notes and History map display labels, compared in upper case, to column
                     ' names. Any other label passes through unchanged. The type is always
                     ' Character, so values are compared as quoted text.
@@ -381,7 +381,7 @@ Partial Public Class usrViewGeneric
                             DBDataMemberName = sCustomField
                     End Select
                     oFieldDataType = FieldDataType.Character
-                Case ACTTableName.History
+                Case ACTTableName.History, ACTTableName.tHistory
                     Select Case sCustomField.ToUpper
 
                         Case "TYPES"

@@ -205,6 +205,8 @@ Partial Public Class ImpactforACT
                     ' DoEvents lets the new form paint before RefreshList loads the records.
                     Application.DoEvents()
                     Cursor.Current = Cursors.WaitCursor
+                    ' as 035's plug-in, before the first refresh: the saved date range is set and the Date Range panel's choice refreshes the list
+                    CurrentfrmViewGeneric.CurrentViewGeneric.RefreshFirstTime()
                     CurrentfrmViewGeneric.CurrentViewGeneric.RefreshList(True)
                     Gallanex.Common.Toolkit.Views.RaiseEventAfterNew(CurrentfrmViewGeneric.CurrentViewGeneric, New CustomViewEventArgs(ViewURN, sEntityName))
                     Gallanex.Common.Toolkit.Views.RaiseEventLoaded(CurrentfrmViewGeneric.CurrentViewGeneric, New CustomViewEventArgs(ViewURN, sEntityName))

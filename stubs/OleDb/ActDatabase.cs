@@ -41,8 +41,8 @@ namespace OleDbProviders
         {
             { "Opportunity", new[] { "TOTAL=AMOUNT", "ESTIMATED_CLOSE_DATE=ESTIMATEDCLOSEDATE", "ACTUAL_CLOSE_DATE=ACTUALCLOSEDATE" } },
             { "Activity", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME" } },
-            { "History", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME", "PRIVATE=ISPRIVATE" } },
-            { "Note", new[] { "NOTE=TEXT", "NOTE_DATE=DISPLAYDATE", "PRIVATE=ISPRIVATE" } },
+            { "History", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME" } },
+            { "Note", new[] { "NOTE=TEXT", "NOTE_DATE=DISPLAYDATE" } },
             { "Product", new[] { "PRODUCT=NAME", "CODE=ITEMNUMBER", "CREATE_DATE=CREATED", "EDIT_DATE=EDITED" } },
         };
 
@@ -205,9 +205,12 @@ namespace OleDbProviders
                     c.TryGetValue("COMPANYNAME", out v); o["COMPANY"] = v;
                 }
             }
-            // Who manages, created and last edited a record (user names), and when it was created and edited.
+            // Who manages, created and last edited a record (user names: a user's ID or, as histories and notes name
+            // them, the ID of the user's contact record), and when it was created and edited.
             var users = root.Elements("User").Where(u => u.Element("ID") != null && u.Element("Name") != null)
                 .ToDictionary(u => u.Element("ID").Value.Trim().ToLowerInvariant(), u => u.Element("Name").Value);
+            foreach (XElement u in root.Elements("User").Where(u => u.Element("ContactID") != null && u.Element("Name") != null))
+                users[u.Element("ContactID").Value.Trim().ToLowerInvariant()] = u.Element("Name").Value;
             foreach (Table t in tables.Values)
             {
                 if (!Entities.Contains(Source(tables, t)) && !customTables.Contains(Source(tables, t), StringComparer.OrdinalIgnoreCase)) continue;
@@ -215,8 +218,8 @@ namespace OleDbProviders
                 t.ActTypes["CREATE_DATE"] = "DATETIME"; t.ActTypes["EDIT_DATE"] = "DATETIME";
                 foreach (var r in t.Rows)
                 {
-                    r["RECORD_MANAGER"] = UserName(users, r, "RECORDMANAGERID", "MANAGERID");
-                    r["RECORD_CREATOR"] = UserName(users, r, "CREATORID", "CREATEDBYID");
+                    r["RECORD_MANAGER"] = UserName(users, r, "RECORDMANAGERID", "MANAGERID", "MANAGEUSERID");
+                    r["RECORD_CREATOR"] = UserName(users, r, "CREATORID", "CREATEDBYID", "CREATEUSERID");
                     r["LAST_EDITED_BY"] = UserName(users, r, "EDITORID");
                     string v;
                     if (r.TryGetValue("CREATED", out v) || r.TryGetValue("CREATEDATE", out v)) r["CREATE_DATE"] = v;
@@ -239,6 +242,7 @@ namespace OleDbProviders
                     foreach (var r in t.Rows) { string v; r.TryGetValue(p[1], out v); r[p[0]] = v; }
                 }
                 if (view.Key == "History") { AddColumn(t, "HISTORY_TYPE"); AddColumn(t, "DURATION"); t.ActTypes["DURATION"] = "NUMBER"; }
+                if (view.Key == "History" || view.Key == "Note") AddColumn(t, "PRIVATE");
                 if (view.Key == "Opportunity") { AddColumn(t, "WEIGHTED_TOTAL"); t.ActTypes["WEIGHTED_TOTAL"] = "CURRENCY"; }
                 if (view.Key == "Activity") { AddColumn(t, "CLEARED"); AddColumn(t, "CLEARED_DATES"); t.ActTypes["CLEARED_DATES"] = "CHARACTER"; }
                 foreach (var r in t.Rows)
@@ -256,6 +260,9 @@ namespace OleDbProviders
                         r["CLEARED"] = a == "true" ? "Yes" : "No";
                         r["CLEARED_DATES"] = a == "true" && b != null && b.Length >= 10 ? b.Substring(0, 10) : null;
                     }
+                    // a history's or note's private flag as ACT!'s Yes/No, which every record has (one the file marks not is
+                    // not private); ActSessionViews answers No for the logged-on user's own
+                    if (view.Key == "History" || view.Key == "Note") { r.TryGetValue("ISPRIVATE", out a); r["PRIVATE"] = a == "true" ? "Yes" : "No"; }
                     if (view.Key != "History") continue;
                     if (r.TryGetValue("HISTORYTYPEID", out a) && a != null && historyTypes.TryGetValue(a.Trim(), out name)) r["HISTORY_TYPE"] = name;
                     if (r.TryGetValue("STARTTIME", out a) && r.TryGetValue("ENDTIME", out b) && DateTime.TryParse(a, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind, out start)

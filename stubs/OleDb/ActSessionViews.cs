@@ -1,8 +1,9 @@
 // Stands in for the views of ACT!'s OLE DB reporting provider that depend on the session's log-on (ACTOLEDB2.1,
 // User ID of the connection string): MY_RECORD (the logged-on user's own contact record), the USER view's columns
 // (USERID as the user's contact, as the add-ons join it to MY_RECORD.CONTACTID; LOGIN, ROLE_NAME, STATUS,
-// STATUSNUM) and ACT_DATABASE_CONFIG (the database's settings: its file's location). A user the database doesn't
-// know is refused, as ACT!'s provider refuses a log-on.
+// STATUSNUM), ACT_DATABASE_CONFIG (the database's settings: its file's location) and the private flag of histories
+// and notes (PRIVATE: Yes for those private to another user, the ones ACT!'s framework keeps from the user; No for
+// those he made). A user the database doesn't know is refused, as ACT!'s provider refuses a log-on.
 using System;
 using System.Data.Common;
 
@@ -31,6 +32,7 @@ namespace OleDbProviders
                 throw new ProviderException("Login failed for user '" + userName + "'.", provider, ProviderException.Fail, 0, "28000", null);
             }
             Run(db, "CREATE TABLE MY_RECORD AS SELECT CONTACT.* FROM CONTACT WHERE CONTACTID IN (SELECT CONTACTID FROM \"USER\" WHERE NAME = ?)", userName ?? "");
+            foreach (string table in new[] { "HISTORY", "NOTE" }) Run(db, "UPDATE " + table + " SET PRIVATE = 'No' WHERE RECORD_CREATOR = ?", userName ?? "");
             return db;
         }
     }

@@ -10,5 +10,9 @@ namespace Act.Framework.Histories
         public HistoryFieldDescriptor(HistoryField field) { StoreTable = "History"; StoreColumn = field.ToString(); }
 
         internal HistoryFieldDescriptor(DataStore store, string column) : base(store, "History", column) { }
+
+        /// <summary>ACT!'s name of a history field: the history's property (StartDate and EndDate for its start and end
+        /// time), not a table's column as a contact field's real name.</summary>
+        public override string Name { get { return StoreColumn == "StartTime" ? "StartDate" : StoreColumn == "EndTime" ? "EndDate" : StoreColumn; } }
     }
 }

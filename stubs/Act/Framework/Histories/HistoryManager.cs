@@ -1,6 +1,6 @@
 // Stands in for Act.Framework.Histories.HistoryManager (ActFramework.Histories): the histories of the database.
-// A history is a row of the History table of the data file: regarding, start and end time, details, its type and
-// the contacts, groups and companies it is attached to. The table is made (and read from the data file) on first use.
+// A history is a row of the History table of the data file: regarding, start and end time, details, its type, its
+// private flag, who recorded and who manages it, and the contacts, groups and companies it is attached to. The table is made (and read from the data file) on first use.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -30,6 +30,9 @@ namespace Act.Framework.Histories
             t.Columns.Add("CompanyIDs");
             t.Columns.Add("IsPrivate", typeof(bool));
             t.Columns.Add("Attachment");
+            // who recorded and who manages it (read back from the file: a private history stays its maker's)
+            t.Columns.Add("CreateUserID", typeof(Guid));
+            t.Columns.Add("ManageUserID", typeof(Guid));
             store.ReadRows(t);
         }
 

@@ -15,5 +15,9 @@ namespace Act.Framework.Notes
         }
 
         internal NoteFieldDescriptor(DataStore store, string column) : base(store, "Note", column) { }
+
+        /// <summary>ACT!'s name of a note field: the note's property (DisplayDate), not a table's column as a contact
+        /// field's real name.</summary>
+        public override string Name { get { return StoreColumn; } }
     }
 }
