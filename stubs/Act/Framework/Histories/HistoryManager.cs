@@ -1,6 +1,7 @@
 // Stands in for Act.Framework.Histories.HistoryManager (ActFramework.Histories): the histories of the database.
 // A history is a row of the History table of the data file: regarding, start and end time, details, its type, its
-// private flag, who recorded and who manages it, and the contacts, groups and companies it is attached to. The table is made (and read from the data file) on first use.
+// private flag, who recorded and who manages it, and the contacts, groups and companies it is attached to. The table
+// is made (and read from the data file) on first use.
 using System;
 using System.Collections.Generic;
 using System.Data;
