@@ -220,18 +220,19 @@ Partial Public Class UsrViewTaskList
 						ActivityList = CustomSubEntityRelations.getActivityList(Me.HostFramework, Me.EntityDataMode,
 								Nothing, Me.ParentEntityID, Me.ParentEntityName, Me.ActivityStatusMode)
 					End If
-				Case EntityViewMode.EntityTabCopy, EntityViewMode.TaskList
+				Case EntityViewMode.EntityTabCopy, EntityViewMode.TaskList, EntityViewMode.Detailed, EntityViewMode.GroupDetail
 
-					'--Get Activities for form attached to tab
+					'--Get Activities for form attached to tab (the plug-in's company, group and opportunity detail tabs:
+					'--Detailed/CompanyDetails, GroupDetail/Activities, GroupDetail/OpportunityActivities)
 
 					Select Case EntityTabMode
 						Case EntityTabMode.Contacts, EntityTabMode.ContactDetails
 							ActivityList = GetActivitiesforContact()
-						Case EntityTabMode.Companies
+						Case EntityTabMode.Companies, EntityTabMode.CompanyDetails
 							ActivityList = GetActivitiesforCompany()
-						Case EntityTabMode.Groups
+						Case EntityTabMode.Groups, EntityTabMode.Activities
 							ActivityList = GetActivitiesforGroup()
-						Case EntityTabMode.opportunities
+						Case EntityTabMode.opportunities, EntityTabMode.OpportunityActivities
 							ActivityList = GetActivitiesforOpportunity()
 					End Select
 

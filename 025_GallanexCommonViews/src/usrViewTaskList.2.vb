@@ -159,13 +159,24 @@ Partial Public Class UsrViewTaskList
 							AddHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
 					End Select
 
-				Case GallanexEnumorators.EntityViewMode.TaskList
-					' The plug-in's contact detail Activities tab (TaskList/ContactDetails, listed as
-					' EntityTabCopy/Contacts) follows the host's current contact as People does above.
-					If EntityTabMode = GallanexEnumorators.EntityTabMode.ContactDetails Then
-						RemoveHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
-						AddHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
-					End If
+				Case GallanexEnumorators.EntityViewMode.TaskList, GallanexEnumorators.EntityViewMode.Detailed, GallanexEnumorators.EntityViewMode.GroupDetail
+					' The plug-in's detail Activities tabs (TaskList/ContactDetails, Detailed/CompanyDetails,
+					' GroupDetail/Activities and GroupDetail/OpportunityActivities, listed as EntityTabCopy/Contacts,
+					' Companies, Groups, opportunities) follow the host's current record as View_full's modes do above.
+					Select Case EntityTabMode
+						Case GallanexEnumorators.EntityTabMode.ContactDetails
+							RemoveHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
+							AddHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
+						Case GallanexEnumorators.EntityTabMode.CompanyDetails
+							RemoveHandler HostApplication.CurrentCompanyChanged, AddressOf RefreshTaskListDetailsView
+							AddHandler HostApplication.CurrentCompanyChanged, AddressOf RefreshTaskListDetailsView
+						Case GallanexEnumorators.EntityTabMode.Activities
+							RemoveHandler HostApplication.CurrentGroupChanged, AddressOf RefreshTaskListDetailsView
+							AddHandler HostApplication.CurrentGroupChanged, AddressOf RefreshTaskListDetailsView
+						Case GallanexEnumorators.EntityTabMode.OpportunityActivities
+							RemoveHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
+							AddHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
+					End Select
 
 				Case GallanexEnumorators.EntityViewMode.ViewAndLink
 					' The plug-in's task list opens its filter panels, which this designer closes
@@ -410,7 +421,7 @@ Partial Public Class UsrViewTaskList
 
 		Me.HostApplication = HostApplication
 		Me.HostFramework = HostFramework
-		' The tab mode must be set before the view mode. In View_full and TaskList the view-mode setter reads
+		' The tab mode must be set before the view mode. In View_full and the plug-in's tab modes the view-mode setter reads
 		' EntityTabMode to choose which host event to hook.
 		Me.EntityTabMode = CType(EntityTabMode, GallanexEnumorators.EntityTabMode)
 		Me.EntityViewMode = CType(EntityViewMode, GallanexEnumorators.EntityViewMode)

@@ -24,6 +24,25 @@ Public Class ActivitiesTabTests
                      DomainHand.Run(Of TabHand, String())(Data, Sub(Hand) Hand.Arm(), Function(Hand) Hand.Texts))
     End Sub
 
+    ''' <summary>
+    ''' The company detail's Activities tab (the plug-in's UsrViewTaskList in Detailed/CompanyDetails), with the enhanced
+    ''' activity tab on, on a data file where Pat Nguyen works for Northwind Tools and her activities are scheduled for the
+    ''' user: Blue Harbor Foods shown, the tab lists Lee Carter's open activity; Northwind Tools shown in the open detail
+    ''' view after, the tab lists Pat Nguyen's.
+    ''' </summary>
+    <Fact>
+    Public Sub CompanyActivitiesTabFollowsTheCurrentCompany()
+        Dim Data As String = Host.SampleCopy()
+        Dim File As XElement = XElement.Load(Data)
+        File.Elements("Contact").First(Function(C) C.Element("FullName").Value = "Pat Nguyen").Element("COMPANYNAME").Value = "Northwind Tools"
+        For Each Activity As XElement In File.Elements("Activity").Where(Function(A) A.Element("ContactIDs").Value.EndsWith("0002-000000000005"))
+            Activity.Element("OrganizerID").Value = "00000000-0000-0000-0001-000000000001"
+        Next
+        File.Save(Data)
+        Assert.Equal({"Blue Harbor Foods:Follow up on quote", "Northwind Tools:Quarterly review,Renewal call"},
+                     DomainHand.Run(Of CompanyTabHand, String())(Data, Sub(Hand) Hand.Arm(), Function(Hand) Hand.Texts))
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -53,8 +72,39 @@ Public Class TabHand
             Tabs.SelectedTab = Tabs.TabPages("activitiesTab")
             Host.Pump(1000)
             Dim Tab As Gallanex.UI.Impact.usrTabControlTaskList = CType(Host.Find(App, "usrTaskListTabControlContactDetails"), Gallanex.UI.Impact.usrTabControlTaskList)
-            Dim Tasks As DataTable = CType(Tab.CurrentView, Gallanex.Common.Views.UsrViewTaskList).oDSTasks.Tables("Tasks")
-            Noted.Add(App.ApplicationState.CurrentContact.FullName & ":" & String.Join(",", Tasks.Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("ACTIVITY Regarding"))).OrderBy(Function(T) T)))
+            Noted.Add(App.ApplicationState.CurrentContact.FullName & ":" & Listed(CType(Tab.CurrentView, Gallanex.Common.Views.UsrViewTaskList)))
+        Next
+        Texts = Noted.ToArray()
+    End Sub
+
+    ''' <summary>The regarding of the activities a task list lists, in order, comma-separated.</summary>
+    Friend Shared Function Listed(ByVal TaskList As Gallanex.Common.Views.UsrViewTaskList) As String
+        Return String.Join(",", TaskList.oDSTasks.Tables("Tasks").Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("ACTIVITY Regarding"))).OrderBy(Function(T) T))
+    End Function
+
+End Class
+
+''' <summary>
+''' A user's hand in the host's application domain: behind the licence check, each company shown in the company detail
+''' view (the first shows the view, the second is shown in it), the view's Activities tab read.
+''' </summary>
+Public Class CompanyTabHand
+    Inherits DomainHand
+
+    Public Texts As String()
+
+    Protected Overrides Sub Use(ByVal App As Act.UI.ActApplication)
+        Host.Pump(1500)
+        FindPlugin(App, "Demo")
+        Invoke("AddhandlersToolkit")
+        Switch(Value("PreferencesCompanyList"), "CurrentView.EnhanceActitityTab")
+        Dim Noted As New List(Of String)
+        For Each Name As String In {"Blue Harbor Foods", "Northwind Tools"}
+            App.UICompanyManager.ShowCompany(App.ActFramework.Companies.GetCompanies().Cast(Of Act.Framework.Companies.Company)().First(Function(C) C.Name = Name))
+            Dim Tabs As TabControl = CType(Host.Find(App, "Tabs"), TabControl)
+            Tabs.SelectedTab = Tabs.TabPages("activitiesTab")
+            Host.Pump(1000)
+            Noted.Add(App.ApplicationState.CurrentCompany.Name & ":" & TabHand.Listed(CType(Host.Find(App, "UsrViewTaskListCompanyDetails"), Gallanex.Common.Views.UsrViewTaskList)))
         Next
         Texts = Noted.ToArray()
     End Sub
