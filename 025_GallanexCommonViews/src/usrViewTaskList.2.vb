@@ -178,9 +178,9 @@ Partial Public Class UsrViewTaskList
 							AddHandler HostApplication.CurrentOpportunityChanged, AddressOf RefreshTaskListDetailsView
 					End Select
 
-				Case GallanexEnumorators.EntityViewMode.ViewAndLink
-					' The plug-in's task list opens its filter panels, which this designer closes
-					' (024's leaves them open).
+				Case GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityViewMode.Dashboard
+					' The plug-in's task list and the dashboard's open their filter panels, which this designer
+					' closes (024's leaves them open).
 					UiPanelGroup2.Closed = False
 					For Each panel As Janus.Windows.UI.Dock.UIPanelBase In UiPanelGroup2.Panels
 						panel.Closed = False

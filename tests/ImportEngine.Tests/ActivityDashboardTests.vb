@@ -34,7 +34,7 @@ Public Class ActivityDashboardTests
     ''' </summary>
     <Fact>
     Public Sub ActivitiesDashboardListsTodaysCall()
-        Assert.Equal({"Today:Call about samples today", "All Dates:Call about samples today,Follow up on quote"}, Run("Activities Dashboard"))
+        Assert.Equal({"Dates panel open:True", "Today:Call about samples today", "All Dates:Call about samples today,Follow up on quote"}, Run("Activities Dashboard"))
     End Sub
 
     ''' <summary>
@@ -95,6 +95,7 @@ Public Class DashboardHand
             Dim Listed As Func(Of String) = Function() String.Join(",", TaskList.oDSTasks.Tables("Tasks").Rows.Cast(Of DataRow)().Select(Function(R) CStr(R("ACTIVITY Regarding"))).OrderBy(Function(T) T))
             ' each range picked in the Date Range panel's grid (its handler refreshes the list)
             Dim Ranges As Janus.Windows.GridEX.GridEX = CType(Host.Find(TaskList, "GridEXDateRange"), Janus.Windows.GridEX.GridEX)
+            Noted.Add("Dates panel open:" & (Not CType(Host.Find(TaskList, "uiPanelDates"), Janus.Windows.UI.Dock.UIPanelBase).Closed))
             For Each Range As String In {"Today", "All Dates"}
                 Ranges.Row = Enumerable.Range(0, Ranges.RowCount).First(Function(I) CStr(Ranges.GetRow(I).Cells("key").Value) = Range)
                 Host.Pump(500)
