@@ -299,7 +299,7 @@ Partial Public Class frmDashboardDesigner
 
                     PivotGridControl1.BringToFront()
                     Me.uiBtnCreateSeries.Visible = False
-                Case GallanexEnumorators.ComponentStyle.List
+                Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
                     pnlDesingerList.Visible = True
 
                     Me.uiBtbnOpenDesigner.Text = "   List Wizard"
@@ -447,7 +447,7 @@ Partial Public Class frmDashboardDesigner
                             Call RefreshDashboard(Me.chkDeferUpdate.Checked)
 
                         End If
-                    Case GallanexEnumorators.ComponentStyle.List
+                    Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
                     Case GallanexEnumorators.ComponentStyle.Guage
 
                 End Select
@@ -476,7 +476,7 @@ Partial Public Class frmDashboardDesigner
 
             Case GallanexEnumorators.ComponentStyle.Pivot
 
-            Case GallanexEnumorators.ComponentStyle.List
+            Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
 
 
             Case GallanexEnumorators.ComponentStyle.Guage

@@ -322,7 +322,7 @@ Partial Public Class frmDashboardDesigner
                         Me.PreferencesDashboard.SetValue("Pivotgrid.SkinName", Me.PivotGridControl1.LookAndFeel.SkinName)
                     End If
 
-                Case GallanexEnumorators.ComponentStyle.GridEx
+                Case GallanexEnumorators.ComponentStyle.GridEx, GallanexEnumorators.ComponentStyle.Grid, GallanexEnumorators.ComponentStyle.List
 
                 Case GallanexEnumorators.ComponentStyle.Guage
 
@@ -576,7 +576,7 @@ Partial Public Class frmDashboardDesigner
                     Else
                         OpenPivotWizard(Me.PreferencesDashboard.PivotConfigurationFilename)
                     End If
-                Case GallanexEnumorators.ComponentStyle.GridEx
+                Case GallanexEnumorators.ComponentStyle.GridEx, GallanexEnumorators.ComponentStyle.Grid, GallanexEnumorators.ComponentStyle.List
                     If Me.PreferencesDashboard Is Nothing Then
                         OpenGridWizard(Me.PivotConfigurationFilename)
                     Else
@@ -624,7 +624,7 @@ Partial Public Class frmDashboardDesigner
                     If oDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                         Me.PivotGridControl1.SaveLayoutToXml(oDialog.FileName, DevExpress.Utils.OptionsLayoutBase.FullLayout)
                     End If
-                Case GallanexEnumorators.ComponentStyle.GridEx
+                Case GallanexEnumorators.ComponentStyle.GridEx, GallanexEnumorators.ComponentStyle.Grid, GallanexEnumorators.ComponentStyle.List
 
                 Case GallanexEnumorators.ComponentStyle.Guage
                     Dim oDialog As New SaveFileDialog

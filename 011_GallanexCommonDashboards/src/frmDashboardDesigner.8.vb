@@ -220,7 +220,7 @@ Partial Public Class frmDashboardDesigner
                 RefresUIChart()
             Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.PivotTable
                 RefreshUIPivot()
-            Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Grid
+            Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Grid, Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.List
             Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Guage
                 RefreshUIGauge()
         End Select

@@ -56,7 +56,7 @@ Partial Public Class frmDashboardDesigner
                     If ChartControl1 IsNot Nothing Then ChartControl1.DataSource = DataSource
                 Case GallanexEnumorators.ComponentStyle.Pivot, GallanexEnumorators.ComponentStyle.PivotTable
                     If PivotGridControl1 IsNot Nothing Then PivotGridControl1.DataSource = DataSource
-                Case GallanexEnumorators.ComponentStyle.List
+                Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
                     If usrViewControl1 IsNot Nothing Then usrViewControl1.RefreshList(True)
             End Select
         Catch ex As Exception

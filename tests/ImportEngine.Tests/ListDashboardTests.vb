@@ -57,4 +57,26 @@ Public Class ListDashboardTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' An administrator's double click on List - Contacts' grid opens its designer showing its list panel with the list view's
+    ''' grid (the designer read its list under the style List, the component sets Grid).
+    ''' </summary>
+    <Fact>
+    Public Sub DesignerShowsTheListsPanel()
+        Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardGridContact), Host.SampleCopy())
+        Try
+            Dim Grid As GridEX = CType(Host.Find(Place(App, "List - Contacts").GetusrDashboardGeneric, "GridEX1"), GridEX)
+            Dim Shown As Boolean = False
+            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                           Dim Panel As Control = Host.Find(F, "pnlDesingerList")
+                                                                           Shown = Panel.Visible AndAlso Host.Find(Panel, "GridEX") IsNot Nothing
+                                                                           CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                       End Sub))
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Grid, {EventArgs.Empty})
+            Assert.True(Shown)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
