@@ -71,12 +71,6 @@ Partial Public NotInheritable Class frmAboutBox
     Private Sub frmAboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            ' This writes the loaded flags back in the same form loadpreferences expects:
-            ' True.ToString.ToUpper gives "TRUE".
-            Preferences.SetValue("LayoutFont.Enabled", chkLayoutFont.Checked.ToString.ToUpper)
-            Preferences.SetValue("ToolbarFont.Enabled", chkToolbarFont.Checked.ToString.ToUpper)
-            Preferences.SetValue("TabPageFont.Enabled", chkTabPageFont.Checked.ToString.ToUpper)
-
             If AssemblyInfo.Title <> "" Then
                 Me.Text = String.Format("About {0}", AssemblyInfo.Title)
             Else
@@ -153,16 +147,21 @@ Partial Public NotInheritable Class frmAboutBox
     Private Sub chkTabPageFont_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTabPageFont.CheckedChanged
         txtFontTabPage.Enabled = CBool(chkTabPageFont.Checked)
         btnFontPickerTabPage.Enabled = CBool(chkTabPageFont.Checked)
+        ' Each tick is stored as it is set, in the form loadpreferences reads back (True.ToString.ToUpper
+        ' gives "TRUE"), so a font pick, which reruns loadpreferences, keeps it.
+        Preferences.SetValue("TabPageFont.Enabled", chkTabPageFont.Checked.ToString.ToUpper)
     End Sub
 
     Private Sub chkToolbarFont_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkToolbarFont.CheckedChanged
         txtFontToolbar.Enabled = CBool(chkToolbarFont.Checked)
         btnFontPickerToolbar.Enabled = CBool(chkToolbarFont.Checked)
+        Preferences.SetValue("ToolbarFont.Enabled", chkToolbarFont.Checked.ToString.ToUpper)
     End Sub
 
     Private Sub chkLayoutFont_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLayoutFont.CheckedChanged
         txtFontLayout.Enabled = CBool(chkLayoutFont.Checked)
         btnFontPickerLayout.Enabled = CBool(chkLayoutFont.Checked)
+        Preferences.SetValue("LayoutFont.Enabled", chkLayoutFont.Checked.ToString.ToUpper)
     End Sub
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
