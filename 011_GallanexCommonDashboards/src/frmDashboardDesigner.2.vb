@@ -444,6 +444,11 @@ Partial Public Class frmDashboardDesigner
                     Case GallanexEnumorators.ComponentStyle.Pivot
                         If Me.PivotGridControl1.DataSource Is Nothing Then
                             Call Pivot.AddDefaultSeries(PivotGridControl1, TableName)
+                            ' The records read name each column "<TABLE> <COLUMN>" (GetDashboardSQLFields); the activity
+                            ' defaults name the views' activity table's ORGANIZER and ACTIVITY_TYPE.
+                            For Each Field As PivotGridField In PivotGridControl1.Fields
+                                If Not Field.FieldName.StartsWith(TableName.ToUpper & " ") Then Field.FieldName = TableName.ToUpper & " " & Field.FieldName
+                            Next
                             Call RefreshDashboard(Me.chkDeferUpdate.Checked)
 
                         End If

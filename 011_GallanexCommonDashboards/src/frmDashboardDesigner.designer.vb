@@ -1174,6 +1174,10 @@ Partial Public Class frmDashboardDesigner
         Me.GridEX.TabIndex = 1
         Me.GridEX.Visible = False
         '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Visible = False
+        '
         'pnlBottom
         '
         Me.pnlBottom.BackColor = System.Drawing.Color.White

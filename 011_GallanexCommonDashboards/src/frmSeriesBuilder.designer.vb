@@ -93,6 +93,10 @@ Partial Class frmSeriesBuilder
         Me.GridEX_AvailUsers.Size = New System.Drawing.Size(267, 144)
         Me.GridEX_AvailUsers.TabIndex = 0
         '
+        'pnlBottonMaster
+        '
+        Me.pnlBottonMaster.Visible = False
+        '
         'uiBtnCancel
         '
         Me.uiBtnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)

@@ -40,7 +40,7 @@ namespace OleDbProviders
         private static readonly Dictionary<string, string[]> Reporting = new Dictionary<string, string[]>
         {
             { "Opportunity", new[] { "TOTAL=AMOUNT", "ESTIMATED_CLOSE_DATE=ESTIMATEDCLOSEDATE", "ACTUAL_CLOSE_DATE=ACTUALCLOSEDATE" } },
-            { "Activity", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME" } },
+            { "Activity", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME", "ACTIVITY_TYPE=TYPENAME" } },
             { "History", new[] { "START_DATE_TIME=STARTTIME", "END_DATE_TIME=ENDTIME" } },
             { "Note", new[] { "NOTE=TEXT", "NOTE_DATE=DISPLAYDATE" } },
             { "Product", new[] { "PRODUCT=NAME", "CODE=ITEMNUMBER", "CREATE_DATE=CREATED", "EDIT_DATE=EDITED" } },
@@ -227,7 +227,7 @@ namespace OleDbProviders
                 }
             }
             // The reporting views' columns: fields under ACT!'s names, a history's type by name and length in minutes, an
-            // opportunity's weighted total.
+            // opportunity's weighted total, an activity's organizer by user name.
             var historyTypes = root.Elements("HistoryType").Where(h => h.Element("ID") != null && h.Element("Name") != null)
                 .ToDictionary(h => h.Element("ID").Value.Trim(), h => h.Element("Name").Value);
             foreach (var view in Reporting)
@@ -244,7 +244,7 @@ namespace OleDbProviders
                 if (view.Key == "History") { AddColumn(t, "HISTORY_TYPE"); AddColumn(t, "DURATION"); t.ActTypes["DURATION"] = "NUMBER"; }
                 if (view.Key == "History" || view.Key == "Note") AddColumn(t, "PRIVATE");
                 if (view.Key == "Opportunity") { AddColumn(t, "WEIGHTED_TOTAL"); t.ActTypes["WEIGHTED_TOTAL"] = "CURRENCY"; }
-                if (view.Key == "Activity") { AddColumn(t, "CLEARED"); AddColumn(t, "CLEARED_DATES"); t.ActTypes["CLEARED_DATES"] = "CHARACTER"; }
+                if (view.Key == "Activity") { AddColumn(t, "CLEARED"); AddColumn(t, "CLEARED_DATES"); t.ActTypes["CLEARED_DATES"] = "CHARACTER"; AddColumn(t, "ORGANIZER"); }
                 foreach (var r in t.Rows)
                 {
                     string a, b, name;
@@ -259,6 +259,7 @@ namespace OleDbProviders
                         r.TryGetValue("ISCLEARED", out a); r.TryGetValue("STARTTIME", out b);
                         r["CLEARED"] = a == "true" ? "Yes" : "No";
                         r["CLEARED_DATES"] = a == "true" && b != null && b.Length >= 10 ? b.Substring(0, 10) : null;
+                        r["ORGANIZER"] = UserName(users, r, "ORGANIZERID");
                     }
                     // a history's or note's private flag as ACT!'s Yes/No, which every record has (one the file marks not is
                     // not private); ActSessionViews answers No for the logged-on user's own
