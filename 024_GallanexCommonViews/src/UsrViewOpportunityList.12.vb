@@ -30,7 +30,7 @@ Partial Public Class UsrViewOpportunityList
 
 #Region " PRODUCT LIST SELECTOR "
 
-    Public Sub GridEX_ProductList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Public Sub GridEX_ProductList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXProductList.MouseDown
         If e.Button = MouseButtons.Right Then
             Dim oHT As Janus.Windows.GridEX.GridArea = Me.GridEXProductList.HitTest(e.X, e.Y)
             ' Right-clicks on hit-test areas 14 and 4 show no menu.
@@ -101,7 +101,7 @@ Partial Public Class UsrViewOpportunityList
         End Select
     End Sub
 
-    Private Sub GridEX_ProductList_CellValueChanged(ByVal sender As Object, ByVal e As Global.Janus.Windows.GridEX.ColumnActionEventArgs)
+    Private Sub GridEX_ProductList_CellValueChanged(ByVal sender As Object, ByVal e As Global.Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEXProductList.CellValueChanged
 
         Try
             If e.Column.ActAsSelector Then
@@ -145,7 +145,7 @@ Partial Public Class UsrViewOpportunityList
     Private Sub GridEX_ProductList_FormattingRow(ByVal sender As Object, ByVal e As Global.Janus.Windows.GridEX.RowLoadEventArgs)
     End Sub
 
-    Private Sub GridEX_ProductList_LoadingRow(ByVal sender As Object, ByVal e As Global.Janus.Windows.GridEX.RowLoadEventArgs)
+    Private Sub GridEX_ProductList_LoadingRow(ByVal sender As Object, ByVal e As Global.Janus.Windows.GridEX.RowLoadEventArgs) Handles GridEXProductList.LoadingRow
         Try
             ' Only rows of type 0 take their check state from the bound condition; other row types
             ' are left as they are.

@@ -32,7 +32,7 @@ Public Class OpportunityListTests
                 Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(List.Controls.Find("GridEX_Opps", True)(0), Janus.Windows.GridEX.GridEX)
                 Dim Shown As DataGridViewColumn() = Grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(C) C.Visible).OrderBy(Function(C) C.DisplayIndex).ToArray()
                 Assert.Equal({"Contact", "Company", "Record Manager", "Name", "Stage", "Status", "Total", "Weighted"}, Shown.Select(Function(C) C.HeaderText).ToArray())
-                ' name, contact, company, stage and total of each row (the sample opportunities have no record manager)
+                ' name, contact, company, stage and total of each row (the record manager left out)
                 Dim Cells As Integer() = {3, 0, 1, 4, 6}
                 Assert.Equal({"Kitchen fit-out|Pat Nguyen|Blue Harbor Foods|Qualified|4500", "Tool supply 2025|Lee Carter|Blue Harbor Foods|Proposal|12000"},
                              Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(R) String.Join("|", Cells.Select(Function(C) R.Cells(Shown(C).Index).FormattedValue))).OrderBy(Function(T) T).ToArray())

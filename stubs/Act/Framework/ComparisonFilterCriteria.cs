@@ -12,7 +12,7 @@ namespace Act.Framework
 
         public string GetClause() { return (field == null ? "" : field.Name) + " = '" + Value + "'"; }
 
-        internal bool PassesRecord(Record record) { return field == null || Passes(record.Get(field.ColumnName)); }
+        internal bool PassesRecord(Record record) { return field == null || Passes(field.ValueOf(record)); }
 
         public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual, None }
 

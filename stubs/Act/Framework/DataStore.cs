@@ -24,7 +24,8 @@ namespace Act.Framework
             AddTable("Contact", "FullName", "COMPANYNAME", "BUSINESS_PHONE", "BUSINESS_EMAIL", "BUSINESS_CITY");
             AddTable("Company", "Name", "Phone", "City");
             AddTable("Group", "Name", "Description", "ContactIDs");
-            AddTable("Opportunity", "Name", "Stage", "Amount:Decimal", "ContactID:Guid", "Status:Int32");
+            AddTable("Opportunity", "Name", "Stage", "Amount:Decimal", "ContactID:Guid", "Status:Int32", "EstimatedCloseDate:DateTime",
+                     "ActualCloseDate:DateTime", "RecordManagerID:Guid");
             AddTable("Activity", "TypeName", "Priority", "StartTime:DateTime", "EndTime:DateTime", "Regarding",
                      "Details", "Location", "IsCleared:Boolean", "IsAlarmed:Boolean", "IsTimeless:Boolean",
                      "UseAllDayBanner:Boolean", "OrganizerID:Guid", "ContactIDs", "RecurCount:Int32",

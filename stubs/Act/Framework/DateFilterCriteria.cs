@@ -29,7 +29,7 @@ namespace Act.Framework
         internal bool PassesRecord(Record record)
         {
             if (field == null) return true;
-            object v = record.Get(field.ColumnName);
+            object v = field.ValueOf(record);
             if (!(v is DateTime)) return false;
             DateTime d = (DateTime)v, start = Start, end = End;
             if (UseShortDateTime) { d = d.Date; start = start.Date; end = end.Date; }

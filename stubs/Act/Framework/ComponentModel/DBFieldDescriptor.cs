@@ -35,6 +35,9 @@ namespace Act.Framework.ComponentModel
             }
         }
 
+        /// <summary>The field's value on a record, as filters read it: its column's.</summary>
+        internal virtual object ValueOf(Record record) { return record.Get(ColumnName); }
+
         /// <summary>The real name: TABLE.COLUMN.</summary>
         public override string Name { get { return StoreColumn == null ? null : TableName + "." + ColumnName.ToUpperInvariant(); } }
 

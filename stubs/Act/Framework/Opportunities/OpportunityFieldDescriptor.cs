@@ -26,6 +26,9 @@ namespace Act.Framework.Opportunities
             }
         }
 
+        /// <summary>Filters read an opportunity's field as GetValue does.</summary>
+        internal override object ValueOf(Record record) { return GetValue(new Opportunity(record)); }
+
         /// <summary>The field's value on an opportunity; a system field's from the opportunity itself.</summary>
         public override object GetValue(object entity)
         {
@@ -47,6 +50,10 @@ namespace Act.Framework.Opportunities
                 case "GROSS_MARGIN": return o.GrossMargin;
                 case "Private": return o.IsPrivate;
                 case "Access_Level": return o.AccessType;
+                case "STAGEID": return o.Stage == null ? (object)null : o.Stage.ID;
+                case "MANAGERCONTACTID":
+                    System.Data.DataRow user = Store.Find("User", o.RecordManagerID);
+                    return user == null || user["ContactID"] is System.DBNull ? null : user["ContactID"];
                 case "PROCESS": return o.Stage == null || o.Stage.Process == null ? null : o.Stage.Process.Name;
                 case "Contact": case "Company":
                     // the opportunity's (first) contact, and that contact's company

@@ -71,6 +71,7 @@ namespace Act.Framework.Opportunities
             Record r = new Record(framework.Store, "Opportunity", null);
             r.Set("CreateDate", System.DateTime.Now);
             r.Set("OpenDate", System.DateTime.Today);
+            r.Set("Status", (int)OpportunityStatus.Open);
             if (framework.CurrentUser != null) { r.Set("Creator", framework.CurrentUser.Name); r.Set("RecordManagerID", framework.CurrentUser.ID); }
             return new Opportunity(r);
         }
@@ -84,11 +85,12 @@ namespace Act.Framework.Opportunities
             return new OpportunityList(GetAll().FindAll(o => FilterClause.PassesAll(filterCriteria, o.Record)));
         }
 
-        /// <summary>The field of the user who manages an opportunity (its RecordManagerID).</summary>
-        public OpportunityFieldDescriptor GetUserFieldDescriptor() { return new OpportunityFieldDescriptor(framework.Store, "RecordManagerID"); }
+        /// <summary>The field of the user who manages an opportunity, by the ID of that user's contact (the key
+        /// AvailUser.ContactId gives the user).</summary>
+        public OpportunityFieldDescriptor GetUserFieldDescriptor() { return new OpportunityFieldDescriptor(framework.Store, "MANAGERCONTACTID"); }
 
-        /// <summary>The field of an opportunity's stage (its Stage).</summary>
-        public OpportunityFieldDescriptor GetStageFieldDescriptor(bool includeProcess) { return new OpportunityFieldDescriptor(framework.Store, "Stage"); }
+        /// <summary>The field of an opportunity's stage, by the stage's ID (Stage.ID).</summary>
+        public OpportunityFieldDescriptor GetStageFieldDescriptor(bool includeProcess) { return new OpportunityFieldDescriptor(framework.Store, "STAGEID"); }
 
         /// <summary>All opportunities, in the order of the database.</summary>
         public OpportunityList GetOpportunities(Act.Shared.Collections.SortCriteria[] sortCriteria = null) { return new OpportunityList(GetAll()); }
