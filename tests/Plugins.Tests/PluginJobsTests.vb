@@ -79,8 +79,8 @@ Public Class PluginJobsTests
         Using App As Act.UI.ActApplication = Host.Start(GetType(DymoAct.GallanexDymo), Host.SampleCopy())
             Host.Pump(1500)
             App.UIContactManager.ShowContact(App.ActFramework.Contacts.GetMyRecord())
-            ' No DYMO printer is installed here and no label saved yet: the window says so, then shows.
-            Host.OnWindows("MessageBox", DialogResult.OK, "MessageBox", DialogResult.OK, "frmDymo", New Action(Of Form)(Sub(F)
+            ' No DYMO printer is installed here: the window says so, then shows the default label.
+            Host.OnWindows("MessageBox", DialogResult.OK, "frmDymo", New Action(Of Form)(Sub(F)
                                                                                                                         Seen = F.Text
                                                                                                                         F.Close()
                                                                                                                     End Sub))
@@ -88,7 +88,7 @@ Public Class PluginJobsTests
             Dim Bar As ToolStrip = CType(App.Controls("Contact Detail Toolbar"), ToolStrip)
             Bar.Items("act-ui://com.act/application/menu/tools/DYMOREPORT").PerformClick()
         End Using
-        Assert.Equal("ACT DYMO", Seen)
+        Assert.Equal("Print 'ActTest'", Seen)
     End Sub
 
     ''' <summary>ImportNotes: its Tools menu item opens the notes import wizard.</summary>

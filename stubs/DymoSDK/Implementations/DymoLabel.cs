@@ -46,14 +46,14 @@ namespace DymoSDK.Implementations
             else o.Element.Add(new XElement(o.Element.Name.Namespace + "Text", value ?? string.Empty));
         }
 
-        /// <summary>The object texts, one per line, drawn on a white label (PNG).</summary>
+        /// <summary>The object texts, each of its lines on a line of its own, drawn on a white label (PNG).</summary>
         public byte[] GetPreviewLabel()
         {
             List<string> lines = new List<string>();
             foreach (LabelObject o in objects)
             {
                 string text = string.Concat(o.Element.Descendants().Where(e => e.Name.LocalName == "String" || e.Name.LocalName == "Text" || e.Name.LocalName == "Data").Select(e => e.Value));
-                if (text.Length > 0) lines.Add(text);
+                if (text.Length > 0) lines.AddRange(text.Replace("\r\n", "\n").Split('\n'));
             }
             using (Font font = new Font(FontFamily.GenericSansSerif, 10f))
             using (Bitmap bitmap = new Bitmap(400, System.Math.Max(100, 20 * lines.Count + 20)))
