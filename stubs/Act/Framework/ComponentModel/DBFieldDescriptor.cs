@@ -49,14 +49,16 @@ namespace Act.Framework.ComponentModel
             }
         }
 
-        /// <summary>The field's alias, or null when it has none.</summary>
+        /// <summary>The field's alias; where none is stored, a custom table's field has its display name as alias (as
+        /// FieldDescriptorManager.GetFields answers), another field none (null).</summary>
         public string Alias
         {
             get
             {
                 DataRow d = Definition;
                 string alias = d == null ? null : d["Alias"] as string;
-                return string.IsNullOrEmpty(alias) ? null : alias;
+                if (!string.IsNullOrEmpty(alias)) return alias;
+                return this is Act.Framework.CustomEntities.CustomEntityFieldDescriptor ? DisplayName : null;
             }
         }
 
