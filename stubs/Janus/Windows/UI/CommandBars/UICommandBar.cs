@@ -65,6 +65,17 @@ namespace Janus.Windows.UI.CommandBars
         /// <summary>Hides the bar.</summary>
         public void Close() { Visible = false; }
 
+        /// <summary>
+        /// Commands that don't fit the bar's width go behind its overflow button. Mono's tool strip, when a command moves
+        /// from the overflow back to the bar (the bar wider, or shown), lays the overflow out again with its former
+        /// commands, which puts that command at the overflow's start, over the bar's first ones: a second pass places it.
+        /// </summary>
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            base.OnLayout(e);
+        }
+
         public void BeginInit() { SuspendLayout(); }
         public void EndInit() { ResumeLayout(); ShowCommands(); }
 
