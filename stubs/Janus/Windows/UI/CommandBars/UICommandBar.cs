@@ -1,6 +1,7 @@
 // Stands in for Janus.Windows.UI.CommandBars.UICommandBar: a tool bar that shows its commands (buttons, menus,
 // separators, the combo boxes and font pickers of the manager's commands of the same key); a click
-// raises the command's Click and the bar's CommandClick with the manager's command (a toggle flips its check).
+// raises the Click of the bar's command and of the manager's command of its key, and the bar's CommandClick with
+// the manager's command (a toggle flips its check).
 using System.Windows.Forms;
 
 namespace Janus.Windows.UI.CommandBars
@@ -142,6 +143,7 @@ namespace Janus.Windows.UI.CommandBars
                 command.IsChecked = !command.IsChecked;
             if (item is ToolStripButton) ((ToolStripButton)item).Checked = command.IsChecked; else ((ToolStripMenuItem)item).Checked = command.IsChecked;
             barCommand.PerformClick();
+            if (command != barCommand) command.PerformClick();
             if (CommandClick != null) CommandClick(this, new CommandEventArgs(command));
         }
 
