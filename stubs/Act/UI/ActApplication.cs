@@ -15,6 +15,8 @@ namespace Act.UI
         internal const string UrnPrint = UrnMenu + "/file/print";
 
         private readonly Dictionary<string, CommandHandler> commands = new Dictionary<string, CommandHandler>(StringComparer.OrdinalIgnoreCase);
+        /// <summary>The URNs registered as menus (RegisterType.Menu): their handler runs when their menu opens.</summary>
+        private readonly HashSet<string> menuCommands = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
         private readonly MenuStrip menu = new MenuStrip { Name = "menuStrip" };
         private readonly Panel viewPanel = new Panel { Name = "viewPanel", Dock = DockStyle.Fill };
         // ACT!'s navigation bar: an explorer bar that plug-ins find by its name, a group per view.
@@ -247,18 +249,35 @@ namespace Act.UI
         {
             ToolStripMenuItem item = new ToolStripMenuItem(c.Text) { Name = c.Urn, Enabled = c.Enabled, ToolTipText = c.Text };
             if (c.Icon != null) item.Image = c.Icon.ToBitmap();
+            AddSubItems(item, c);
+            if (c.SubItems.Length == 0)
+            {
+                string urn = c.Urn;
+                item.Click += delegate { c.PerformClick(); ExecuteCommand(urn); };
+            }
+            else if (menuCommands.Contains(c.Urn)) item.DropDownOpening += delegate { OpenMenu(item, c); };
+            return item;
+        }
+
+        private void AddSubItems(ToolStripMenuItem item, CommandBarControl c)
+        {
             foreach (CommandBarControl sub in c.SubItems)
             {
                 if (!sub.IsVisible) continue;
                 if (sub.HasSeparator && item.DropDownItems.Count > 0) item.DropDownItems.Add(new ToolStripSeparator());
                 item.DropDownItems.Add(MenuItem(sub));
             }
-            if (c.SubItems.Length == 0)
-            {
-                string urn = c.Urn;
-                item.Click += delegate { c.PerformClick(); ExecuteCommand(urn); };
-            }
-            return item;
+        }
+
+        /// <summary>A menu registered as such opens: its handler runs (it may change the menu's items), then the
+        /// menu shows its items as they are now.</summary>
+        private void OpenMenu(ToolStripMenuItem item, CommandBarControl c)
+        {
+            CommandBarControl.AnyChanged -= CommandBarsChanged;
+            try { ExecuteCommand(c.Urn); }
+            finally { CommandBarControl.AnyChanged += CommandBarsChanged; }
+            item.DropDownItems.Clear();
+            AddSubItems(item, c);
         }
 
         /// <summary>ACT!'s bars that belong to one view, with the view that shows them.</summary>
@@ -302,7 +321,11 @@ namespace Act.UI
             if (commands.TryGetValue(urn, out h) && h != null) h(urn);
         }
 
-        public void RegisterCommand(string urn, CommandHandler handler, RegisterType type) { commands[urn] = handler; }
+        public void RegisterCommand(string urn, CommandHandler handler, RegisterType type)
+        {
+            commands[urn] = handler;
+            if (type == RegisterType.Menu) menuCommands.Add(urn);
+        }
         public void RegisterCommand(string urn, CommandHandler handler) { commands[urn] = handler; }
 
         public void RevokeCommand(string urn) { commands.Remove(urn); }

@@ -11,6 +11,7 @@ namespace DevExpress.XtraGrid.Columns
         public new void AddRange(System.Collections.Generic.IEnumerable<GridColumn> columns)
         {
             base.AddRange(columns);
+            foreach (GridColumn c in this) c.View = view;
             if (view.GridControl != null && view.GridControl.MainView == view) view.GridControl.ApplyViewColumns();
         }
     }

@@ -52,8 +52,8 @@ namespace Gallanex.AI.UI.forms
 
                 // A missing preference or any value other than "TRUE" leaves the box unchecked, so
                 // absent settings mean "do not share".
-                chkIsVisibleStudio.Checked = (Preferences.GetValue("CurrentView.ContactDetailsView.Visible") == "TRUE");
-                chkIsVisibleContactList.Checked = (Preferences.GetValue("CurrentView.ContactListView.Visible") == "TRUE");
+                chkIsVisibleStudio.Checked = (Preferences.GetValue("CurrentView.Contact_DetailView.Visible") == "TRUE");
+                chkIsVisibleContactList.Checked = (Preferences.GetValue("CurrentView.Contact_ListView.Visible") == "TRUE");
 
                 // Setting Checked here raises SendContact_CheckedChanged, which shows the consent
                 // prompt when the stored value is "TRUE".
@@ -116,10 +116,10 @@ namespace Gallanex.AI.UI.forms
 
                 // Booleans are stored as "TRUE" or "FALSE"; loading compares against "TRUE"
                 // exactly, so any other casing or value reads back as unchecked.
-                Preferences.SetValue("CurrentView.ContactDetailsView.Visible",
+                Preferences.SetValue("CurrentView.Contact_DetailView.Visible",
                                                                 chkIsVisibleStudio.Checked.ToString().ToUpper());
 
-                Preferences.SetValue("CurrentView.ContactListView.Visible",
+                Preferences.SetValue("CurrentView.Contact_ListView.Visible",
                                                                 chkIsVisibleContactList.Checked.ToString().ToUpper());
 
                 Preferences.SetValue(ACTTableName.CONTACT + ".SEND.CONTACT",
