@@ -47,8 +47,8 @@ namespace AI.Tests
                 {
                     if (!form.Visible || form is ActApplication || handled.Contains(form)) continue;
                     if (form is frmAiError) { error = error ?? form.Text; form.Close(); }
-                    else if (onForm(form)) handled.Add(form);
                     else if (form.GetType().Name.Contains("MessageBox")) form.DialogResult = DialogResult.OK;
+                    else if (onForm(form)) handled.Add(form);
                     else form.Close();
                 }
             };
@@ -81,8 +81,8 @@ namespace AI.Tests
                 if (about == null) return false;
                 ((Button)Field(about, "btnTabReports")).PerformClick();
                 var grid = (DevExpress.XtraGrid.GridControl)Field(about, "grdReports");
-                DataGridViewColumn column = grid.Columns["colReportName"];
-                if (column.Visible && grid.Rows.Count > 0) shownName = Convert.ToString(grid.Rows[0].Cells[column.Index].Value);
+                DataGridViewColumn column = grid.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => c.Visible && c.DataPropertyName == "ReportName");
+                if (column != null && grid.Rows.Count > 0) shownName = Convert.ToString(grid.Rows[0].Cells[column.Index].Value);
                 about.BeginInvoke(new Action(() => { if (shownName != null) ((Button)Field(about, "btnReportRun")).PerformClick(); about.Close(); }));
                 return true;
             }, (app, plugin) =>
