@@ -73,6 +73,7 @@ Public Class OpportunityListFilterTests
                 Dim Ranges As Janus.Windows.GridEX.GridEX = Grid(List, "GridEXDateRange")
                 Dim Statuses As Janus.Windows.GridEX.GridEX = Grid(List, "GridEXStatus")
                 Dim Stages As TreeView = StageList(List)
+                Dim Products As Janus.Windows.GridEX.GridEX = Grid(List, "GridEXProductList")
                 Dim Keys As String() = Ranges.GetRows().Select(Function(R) CStr(R.DataRow.Key)).ToArray()
                 Try
                     ' All Dates, every status and stage, the user's opportunities
@@ -85,11 +86,16 @@ Public Class OpportunityListFilterTests
                     ClickTick(Statuses, "Open")
                     ClickStage(Stages, "Proposal")
                     Assert.Equal({"Kitchen fit-out"}, Shown(List))
+                    ClickStage(Stages, "Proposal")
+                    ' a product unticked: only opportunities holding a ticked product ("Tool supply 2025" holds the drill, CD-100)
+                    ClickTick(Products, "TC-20")
+                    Assert.Equal({"Tool supply 2025"}, Shown(List))
                 Finally
                     ' the panels' choices are the user's preferences: back to all
                     Ranges.Row = Array.IndexOf(Keys, "All Dates")
                     If Not Statuses.GetRows().First(Function(R) CStr(R.DataRow.Key) = "Open").IsChecked Then ClickTick(Statuses, "Open")
                     If Not Stages.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(N) N.Text = "Proposal").Checked Then ClickStage(Stages, "Proposal")
+                    If Not Products.GetRows().First(Function(R) CStr(R.DataRow.Key) = "TC-20").IsChecked Then ClickTick(Products, "TC-20")
                 End Try
             End Using
         Finally

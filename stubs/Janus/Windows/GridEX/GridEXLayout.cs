@@ -23,14 +23,19 @@ namespace Janus.Windows.GridEX
         public void Update() { }
 
         /// <summary>Adds to the table the root-table columns the layout text names, in the form GridEX.SaveLayoutFile
-        /// writes (key, field, caption, visibility, width, position, format; ActAsSelector for the row checks' column); a layout
-        /// without text adds none.</summary>
+        /// writes (key, field, caption, visibility, width, position, format; ActAsSelector for the row checks' column), and
+        /// its child tables (ChildTables/Table: key, relation, caption, columns alike); a layout without text adds none.</summary>
         internal void FillColumns(GridEXTable table)
         {
             if (string.IsNullOrEmpty(LayoutString)) return;
             System.Xml.XmlDocument doc = new System.Xml.XmlDocument();
             doc.LoadXml(LayoutString);
-            foreach (System.Xml.XmlElement e in doc.SelectNodes("/GridEXLayoutData/RootTable/Column"))
+            FillTable(table, doc.SelectSingleNode("/GridEXLayoutData/RootTable"));
+        }
+
+        private static void FillTable(GridEXTable table, System.Xml.XmlNode node)
+        {
+            foreach (System.Xml.XmlElement e in node.SelectNodes("Column"))
             {
                 GridEXColumn c = new GridEXColumn(e.GetAttribute("Key"));
                 if (e.HasAttribute("DataMember")) c.DataMember = e.GetAttribute("DataMember");
@@ -44,6 +49,12 @@ namespace Janus.Windows.GridEX
                 bool selector;
                 if (bool.TryParse(e.GetAttribute("ActAsSelector"), out selector)) c.ActAsSelector = selector;
                 table.AddColumn(c);
+            }
+            foreach (System.Xml.XmlElement e in node.SelectNodes("ChildTables/Table"))
+            {
+                GridEXTable child = new GridEXTable { Key = e.GetAttribute("Key"), DataMember = e.GetAttribute("DataMember"), Caption = e.GetAttribute("Caption") };
+                table.AddChildTable(child);
+                FillTable(child, e);
             }
         }
     }
