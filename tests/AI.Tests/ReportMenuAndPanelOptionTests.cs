@@ -91,7 +91,6 @@ namespace AI.Tests
                 new Gallanex.AI.Reports.XtraReportAi { Name = "Sales" }.SaveLayout(Path.Combine(preferences.PreferenceFolderActReports, "Sales.repx"));
 
                 ToolStripMenuItem studio = MenuItem(app.MainMenuStrip.Items, AIAU.Gallanex_URN_ViewName);
-                app.Width = 1600;
                 studio.ShowDropDown();
                 ToolStripMenuItem report = MenuItem(studio.DropDownItems, AIAU.Gallanex_URN_ViewName + "/Reports/Sales");
                 studio.HideDropDown();

@@ -17,7 +17,8 @@ namespace Act.UI
         private readonly Dictionary<string, CommandHandler> commands = new Dictionary<string, CommandHandler>(StringComparer.OrdinalIgnoreCase);
         /// <summary>The URNs registered as menus (RegisterType.Menu): their handler runs when their menu opens.</summary>
         private readonly HashSet<string> menuCommands = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
-        private readonly MenuStrip menu = new MenuStrip { Name = "menuStrip" };
+        // ACT!'s menu bar shows all its top-level menus, wrapping to another row where they don't fit.
+        private readonly MenuStrip menu = new MenuStrip { Name = "menuStrip", LayoutStyle = ToolStripLayoutStyle.Flow };
         private readonly Panel viewPanel = new Panel { Name = "viewPanel", Dock = DockStyle.Fill };
         // ACT!'s navigation bar: an explorer bar that plug-ins find by its name, a group per view.
         private readonly Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar navBar = new Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar { Name = "ultraExplorerBar1", Dock = DockStyle.Left, Width = 120 };
