@@ -13,8 +13,8 @@ if [ ! -x /usr/sbin/cupsd ] || [ ! -e /usr/lib/cups/backend/cups-pdf ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null
 fi
 cups_up() { [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ]; }
-cups_up || { /usr/sbin/cupsd || true; for i in 1 2 3 4 5; do cups_up && break; sleep 1; done; }
-lpstat -v PDF >/dev/null 2>&1 || { /usr/sbin/lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; /usr/sbin/lpadmin -d PDF; } || true
+cups_up || { /usr/sbin/cupsd; for i in 1 2 3 4 5; do cups_up && break; sleep 1; done; }
+lpstat -v PDF >/dev/null 2>&1 || { /usr/sbin/lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; /usr/sbin/lpadmin -d PDF; }
 export MONO_IOMAP=all
 dotnet msbuild build.proj -t:Restore -v:q -nologo
 dotnet msbuild build.proj -v:m -nologo -m:1 "$@"
