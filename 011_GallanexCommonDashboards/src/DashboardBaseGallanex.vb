@@ -99,11 +99,7 @@ Public Class DashboardBaseGallanex
             ' views' pivot (usrPivotGeneric.LoadLayout) and the dashboard designer give them.
             If ComponentStyle = ComponentStyle.Pivot AndAlso Not IO.File.Exists(_Preferences.PivotConfigurationFilename) Then
                 usrDashboard.PivotGridControl1.Fields.Clear()
-                Pivot.AddDefaultSeries(usrDashboard.PivotGridControl1, TableName)
-                ' as the designer names them after the records' "<TABLE> <COLUMN>" (the activity defaults name the views' columns)
-                For Each Field As DevExpress.XtraPivotGrid.PivotGridField In usrDashboard.PivotGridControl1.Fields
-                    If Not Field.FieldName.StartsWith(TableName.ToUpper & " ") Then Field.FieldName = TableName.ToUpper & " " & Field.FieldName
-                Next
+                Pivot.AddDashboardDefaultSeries(usrDashboard.PivotGridControl1, TableName)
             End If
             RefreshData()
         Catch ex As Exception

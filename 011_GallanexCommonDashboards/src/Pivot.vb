@@ -198,6 +198,17 @@ Public Class Pivot
     End Sub
 
     ''' <summary>
+    ''' The table's default fields for a dashboard's pivot, named as the dashboard's records name their columns
+    ''' ("TABLE COLUMN", GetDashboardSQLFields); the activity defaults name the views' plain columns.
+    ''' </summary>
+    Public Shared Sub AddDashboardDefaultSeries(ByVal PivotControl As PivotGridControl, ByVal TableName As String)
+        AddDefaultSeries(PivotControl, TableName)
+        For Each Field As PivotGridField In PivotControl.Fields
+            If Not Field.FieldName.StartsWith(TableName.ToUpper & " ") Then Field.FieldName = TableName.ToUpper & " " & Field.FieldName
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Hides the header areas and their menus, so fields cannot be rearranged or filtered from the
     ''' grid. The grid then shows a compact table.
     ''' </summary>

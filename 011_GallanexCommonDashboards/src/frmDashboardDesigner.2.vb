@@ -443,12 +443,7 @@ Partial Public Class frmDashboardDesigner
                         Call RefreshDashboard(Me.chkDeferUpdate.Checked)
                     Case GallanexEnumorators.ComponentStyle.Pivot
                         If Me.PivotGridControl1.DataSource Is Nothing Then
-                            Call Pivot.AddDefaultSeries(PivotGridControl1, TableName)
-                            ' The records read name each column "<TABLE> <COLUMN>" (GetDashboardSQLFields); the activity
-                            ' defaults name the views' activity table's ORGANIZER and ACTIVITY_TYPE.
-                            For Each Field As PivotGridField In PivotGridControl1.Fields
-                                If Not Field.FieldName.StartsWith(TableName.ToUpper & " ") Then Field.FieldName = TableName.ToUpper & " " & Field.FieldName
-                            Next
+                            Call Pivot.AddDashboardDefaultSeries(PivotGridControl1, TableName)
                             Call RefreshDashboard(Me.chkDeferUpdate.Checked)
 
                         End If

@@ -52,16 +52,14 @@ namespace Act.Framework.ComponentModel
             }
         }
 
-        /// <summary>The field's alias; where none is stored, a custom table's field has its display name as alias (as
-        /// FieldDescriptorManager.GetFields answers), another field none (null).</summary>
-        public string Alias
+        /// <summary>The field's alias, or null when it has none.</summary>
+        public virtual string Alias
         {
             get
             {
                 DataRow d = Definition;
                 string alias = d == null ? null : d["Alias"] as string;
-                if (!string.IsNullOrEmpty(alias)) return alias;
-                return this is Act.Framework.CustomEntities.CustomEntityFieldDescriptor ? DisplayName : null;
+                return string.IsNullOrEmpty(alias) ? null : alias;
             }
         }
 

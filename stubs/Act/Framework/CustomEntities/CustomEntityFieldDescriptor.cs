@@ -6,5 +6,9 @@ namespace Act.Framework.CustomEntities
     {
         public CustomEntityFieldDescriptor() { }
         internal CustomEntityFieldDescriptor(DataStore store, string table, string column) : base(store, table, column) { }
+
+        /// <summary>Where none is stored, a custom table's field has its display name as alias (as
+        /// FieldDescriptorManager.GetFields answers).</summary>
+        public override string Alias { get { return base.Alias ?? DisplayName; } }
     }
 }
