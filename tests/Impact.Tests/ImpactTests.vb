@@ -337,7 +337,7 @@ Public Class HostHand
     Public Label As String
     Public LabelText As String
     Private Window As String
-    Private WindowOpen, Closing As Boolean
+    Private Returned, Closing As Boolean
 
     Public Overloads Sub Arm(ByVal Urn As String, ByVal Window As String)
         Me.Urn = Urn
@@ -350,7 +350,6 @@ Public Class HostHand
             F.BeginInvoke(New Action(AddressOf F.Close))
         ElseIf Name.Contains(Window) Then
             Seen = True
-            WindowOpen = True
             If Label IsNot Nothing AndAlso LabelText Is Nothing Then LabelText = CStr(F.Invoke(New Func(Of String)(Function() Host.Find(F, Label).Text)))
             F.BeginInvoke(New Action(AddressOf F.Close))
         Else
@@ -359,19 +358,24 @@ Public Class HostHand
     End Sub
 
     Protected Overrides Function Round() As Boolean
-        ' Once the window was seen and has closed (its modal loop ended), the host is closed; dialogs it
-        ' shows on closing are answered too.
-        If Seen AndAlso Not WindowOpen AndAlso App IsNot Nothing AndAlso Not Closing Then
+        ' Once the window was seen and the click that opened it has returned (the window's modal loop ended: the host
+        ' closed within that loop ends that loop, not the host's), the host is closed; dialogs it shows on closing are
+        ' answered too.
+        If Seen AndAlso Returned AndAlso App IsNot Nothing AndAlso Not Closing Then
             Closing = True
             App.BeginInvoke(New Action(AddressOf App.Close))
         End If
-        WindowOpen = False
         If Closing AndAlso (App.IsDisposed OrElse Not Application.OpenForms.Cast(Of Form).Contains(App)) Then Return True
-        If Not Clicked AndAlso App IsNot Nothing AndAlso App.IsHandleCreated Then
+        ' The menu is clicked once the host is logged on (its first view shown), as a user does: a click queued while a
+        ' plug-in's logon window was open ran within that window's loop.
+        If Not Clicked AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.CurrentView IsNot Nothing Then
             Dim Item As ToolStripMenuItem = CType(App.Invoke(New Func(Of ToolStripMenuItem)(Function() Host.MenuItem(App, Urn))), ToolStripMenuItem)
             If Item IsNot Nothing Then
                 Clicked = True
-                App.BeginInvoke(New Action(AddressOf Item.PerformClick))
+                App.BeginInvoke(New Action(Sub()
+                                               Item.PerformClick()
+                                               Returned = True
+                                           End Sub))
             End If
         End If
         Return False
