@@ -1,12 +1,20 @@
 #!/usr/bin/env bash
 # Builds everything (build.proj: stand-ins, then the parts in two phases) and runs every test project
-# under Mono and Xvfb. Installs Debian's mono-complete and xvfb where they are missing.
+# under Mono and Xvfb. Installs Debian's mono-complete and xvfb where they are missing, and a PDF printer (CUPS).
 set -euo pipefail
 cd "$(dirname "$0")"
 if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth >/dev/null
 fi
+# A printer, as print previews need one (Mono's page settings answer only for an installed printer): CUPS's PDF printer.
+if [ ! -x /usr/sbin/cupsd ] || [ ! -e /usr/lib/cups/backend/cups-pdf ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null
+fi
+cups_up() { [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ]; }
+cups_up || { /usr/sbin/cupsd || true; for i in 1 2 3 4 5; do cups_up && break; sleep 1; done; }
+lpstat -v PDF >/dev/null 2>&1 || { /usr/sbin/lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; /usr/sbin/lpadmin -d PDF; } || true
 export MONO_IOMAP=all
 dotnet msbuild build.proj -t:Restore -v:q -nologo
 dotnet msbuild build.proj -v:m -nologo -m:1 "$@"
