@@ -3,14 +3,13 @@
 # under Mono and Xvfb. Installs Debian's mono-complete and xvfb where they are missing, and a PDF printer (CUPS).
 set -euo pipefail
 cd "$(dirname "$0")"
-if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth >/dev/null
-fi
+packages=""
+command -v mono >/dev/null && command -v xvfb-run >/dev/null || packages="mono-complete xvfb xauth"
 # A printer, as print previews need one (Mono's page settings answer only for an installed printer): CUPS's PDF printer.
-if [ ! -x /usr/sbin/cupsd ] || [ ! -e /usr/lib/cups/backend/cups-pdf ]; then
+[ -x /usr/sbin/cupsd ] && [ -e /usr/lib/cups/backend/cups-pdf ] || packages="$packages cups printer-driver-cups-pdf"
+if [ -n "$packages" ]; then
   apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $packages >/dev/null
 fi
 cups_up() { [ "$(lpstat -r 2>/dev/null)" = "scheduler is running" ]; }
 cups_up || { /usr/sbin/cupsd || true; for i in 1 2 3 4 5; do cups_up && break; sleep 1; done; }
