@@ -367,7 +367,7 @@ Public Class HostHand
         End If
         If Closing AndAlso (App.IsDisposed OrElse Not Application.OpenForms.Cast(Of Form).Contains(App)) Then Return True
         ' The menu is clicked once the host is logged on (its first view shown), as a user does: a click queued while a
-        ' plug-in's logon window was open ran within that window's loop.
+        ' plug-in's logon window was open would run within that window's loop.
         If Not Clicked AndAlso App IsNot Nothing AndAlso App.IsHandleCreated AndAlso App.CurrentView IsNot Nothing Then
             Dim Item As ToolStripMenuItem = CType(App.Invoke(New Func(Of ToolStripMenuItem)(Function() Host.MenuItem(App, Urn))), ToolStripMenuItem)
             If Item IsNot Nothing Then
