@@ -14,12 +14,12 @@ namespace AI.Tests
     /// <summary>Impact Studio's Run Report menu, the About window's Reports page and its panel option, behind the licence check.</summary>
     public class ReportMenuAndPanelOptionTests
     {
-        private static object Field(object owner, string name)
+        internal static object Field(object owner, string name)
         {
             return owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(owner);
         }
 
-        private static ToolStripMenuItem MenuItem(ToolStripItemCollection items, string urn)
+        internal static ToolStripMenuItem MenuItem(ToolStripItemCollection items, string urn)
         {
             foreach (ToolStripMenuItem item in items.OfType<ToolStripMenuItem>())
             {
@@ -32,7 +32,7 @@ namespace AI.Tests
 
         /// <summary>The host started with the plug-in, logged on behind its licence check (the nag closed); each
         /// window then opened is handed to <paramref name="onForm"/> (once), an error window fails the test.</summary>
-        private static void WithPlugin(Func<Form, bool> onForm, Action<ActApplication, AIAU> run)
+        internal static void WithPlugin(Func<Form, bool> onForm, Action<ActApplication, AIAU> run)
         {
             AIAU plugin = ActHost.PluginLoader.CreatePlugins(typeof(AIAU).Assembly).OfType<AIAU>().Single();
             string file = Path.Combine(Path.GetTempPath(), "act-" + Guid.NewGuid().ToString("N"), "sample.xml");

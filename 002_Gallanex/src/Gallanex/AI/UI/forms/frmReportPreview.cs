@@ -19,7 +19,7 @@ namespace Gallanex.AI.UI.forms
         internal XtraReportAi Report { get; }
 
         public frmReportPreview(ActApplication hostApplication, ActFramework hostFramework, PreferencesAI preferences, string reportRepxFileName)
-            : this(hostApplication, hostFramework, preferences, LoadReport(reportRepxFileName))
+            : this(hostApplication, hostFramework, preferences, LoadReport(hostApplication, hostFramework, reportRepxFileName))
         {
         }
 
@@ -36,11 +36,15 @@ namespace Gallanex.AI.UI.forms
             printControl.PrintingSystem = report.PrintingSystem;
         }
 
-        private static XtraReportAi LoadReport(string fileName)
+        /// <summary>The saved report loaded as Report.Modify loads it: layout, AI data on the database, current records, rows.</summary>
+        private static XtraReportAi LoadReport(ActApplication hostApplication, ActFramework hostFramework, string fileName)
         {
             var report = new XtraReportAi { ReportPath = fileName };
             using (var stream = new FileStream(fileName, FileMode.Open, FileAccess.Read))
                 DevExpress.Utils.DeserializationSettings.InvokeTrusted(() => report.LoadLayoutFromXml(stream, true));
+            report.LoadAiFromFile(fileName, hostFramework.CurrentACTOLEDB2, hostFramework.CurrentDatabase);
+            ReportHelpers.AttachCurrentContext(report, hostApplication);
+            report.RefreshDataSet();
             return report;
         }
     }
