@@ -222,6 +222,15 @@ namespace Act.UI
 
         private void CommandBarsChanged(object sender, EventArgs e) { BuildMenus(); }
 
+        /// <summary>The window lays out its bars and panels also when AutoSize (a plug-in may set it): Mono's Form
+        /// skips its layout while AutoSize leaves its size as it is, so the tool strips added on a view change stayed
+        /// undocked over the menu bar, their items not shown.</summary>
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            if (AutoSize) LayoutEngine.Layout(this, e);
+        }
+
         /// <summary>Shows the "Connected Menus" bar as the menu strip and the other bars as tool strips.</summary>
         private void BuildMenus()
         {
