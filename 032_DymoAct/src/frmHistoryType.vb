@@ -17,6 +17,9 @@ Public Class frmHistoryType
             Me.Preferences = userPreferences
 
             chkPostCreateHistory.Checked = False
+            For Each oHistoryType As Act.Framework.Histories.HistoryType In HostFramework.Histories.GetHistoryTypes()
+                cboHistoryResult.Items.Add(oHistoryType.Name)
+            Next
             ' A stored result that is not one of the list items leaves nothing selected, so saving
             ' with Create History checked asks the user to pick one.
             cboHistoryResult.SelectedItem = userPreferences.GetValue("Dymo.PostAction.CreateHistory.Result")
