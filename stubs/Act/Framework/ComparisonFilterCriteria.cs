@@ -31,6 +31,13 @@ namespace Act.Framework
                 string t = want.ToString().Trim();
                 want = t != "0" && t.Length > 0 && !string.Equals(t, "false", StringComparison.OrdinalIgnoreCase);
             }
+            else if (fieldValue is Guid && want is string)
+            {
+                // a text that is no Guid (as "") is no value of the field: no record matches, as a database's comparison finds none
+                Guid id;
+                if (!Guid.TryParse((string)want, out id)) return false;
+                want = id;
+            }
             else if (fieldValue != null && want != null && !(want.GetType() == fieldValue.GetType()))
                 want = Convert.ChangeType(want, fieldValue.GetType());
             if (Comparison == Operation.NotEqual || Comparison == Operation.NotEquals) return !Equals(fieldValue, want);
