@@ -218,7 +218,7 @@ Partial Public Class frmDashboardDesigner
         Select Case EntityDashboardMode
             Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Chart
                 RefresUIChart()
-            Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.PivotTable
+            Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.PivotTable, Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Pivot
                 RefreshUIPivot()
             Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Grid, Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.List
             Case Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Guage

@@ -13,7 +13,9 @@ Partial Public Class frmDashboardDesigner
     ''' the statement built from the date range (All Dates, the list's first row, while none is chosen), date field (none
     ''' chosen: the settings' default date field), filter, record managers and cleared-activities option, as Open
     ''' Query builds it. The first records read give the hidden grid its columns, and the date field list its fields.
-    ''' With DeferUpdate (the Defer update box) nothing is read: Update Dashboard does it.
+    ''' With DeferUpdate (the Defer update box) nothing is read: Update Dashboard does it. With no record manager ticked
+    ''' (the statement is empty) no records are shown. The pivot gets them only after the designer's Load has given a pivot
+    ''' without data its default fields.
     ''' </summary>
     Private Sub RefreshDashboard(ByVal DeferUpdate As Boolean)
         If DeferUpdate Then Return
@@ -43,7 +45,11 @@ Partial Public Class frmDashboardDesigner
                     End If
                     statement = SQL.GetDashboardSQLStatement(HostFramework, TableName, String.Empty, DateRangeFilterCondition, GetFilterCondition(FilterEditor1.FilterCondition), String.Empty, GetSelectedUsers(), FieldDate, RangeStart, RangeEnd, chkActivityCleared.Checked)
                 End If
-                table = SQL.getSQLDataTable(HostFramework, GallanexEnumorators.EntityDataMode.Production, statement, TableName)
+                If String.IsNullOrEmpty(statement) Then
+                    table = If(DataSource Is Nothing, New DataTable(TableName), DataSource.Clone())
+                Else
+                    table = SQL.getSQLDataTable(HostFramework, GallanexEnumorators.EntityDataMode.Production, statement, TableName)
+                End If
             End If
             DataSource = table
             If GridEX.RootTable Is Nothing OrElse GridEX.RootTable.Columns.Count = 0 Then
@@ -55,7 +61,7 @@ Partial Public Class frmDashboardDesigner
                 Case GallanexEnumorators.ComponentStyle.Chart
                     If ChartControl1 IsNot Nothing Then ChartControl1.DataSource = DataSource
                 Case GallanexEnumorators.ComponentStyle.Pivot, GallanexEnumorators.ComponentStyle.PivotTable
-                    If PivotGridControl1 IsNot Nothing Then PivotGridControl1.DataSource = DataSource
+                    If PivotGridControl1 IsNot Nothing AndAlso isFormLoaded Then PivotGridControl1.DataSource = DataSource
                 Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
                     If usrViewControl1 IsNot Nothing Then usrViewControl1.RefreshList(True)
             End Select
@@ -66,10 +72,12 @@ Partial Public Class frmDashboardDesigner
 
     ''' <summary>
     ''' Fills the date range's field list with the date columns of the dashboard's records (value: the column's data
-    ''' member, as the preferences keep it; text: its caption), in order of their text.
+    ''' member, as the preferences keep it; text: its caption), in order of their text. Before any are read, the hidden
+    ''' grid takes the structure of the records the designer was given (none: no columns).
     ''' </summary>
     Private Sub PopulateDateFieldsGeneric()
         Try
+            If Me.GridEX.RootTable Is Nothing Then Me.GridEX.SetDataBinding(DataSource, "")
             Me.cboDateFields.Items.Clear()
             Me.cboDateFields.DisplayMember = "Name"
             For Each Element As Janus.Windows.GridEX.GridEXColumn In Me.GridEX.RootTable.Columns

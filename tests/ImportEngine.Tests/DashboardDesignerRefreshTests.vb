@@ -1,0 +1,105 @@
+Imports System.Windows.Forms
+Imports Xunit
+Imports Gallanex.Common.Dashboards
+Imports Gallanex.Common.Utilities
+Imports DevExpress.XtraCharts
+Imports Janus.Windows.GridEX
+Imports Gallanex.Common.GridEx
+
+''' <summary>
+''' The dashboard designer's refresh in the order of the designer's Load: components placed as the host's dashboard view
+''' places them (as in ListDashboardTests), their designer opened by the administrator's double click.
+''' </summary>
+Public Class DashboardDesignerRefreshTests
+
+    ''' <summary>
+    ''' Pivot - Activity, no layout saved: after the designer's Load, with All Dates and all record managers, its pivot shows
+    ''' its default fields with the count of each organizer's open activities, and its field list the records' columns
+    ''' (the refresh gave it its records before the Load's check for a pivot without data, which then added no fields).
+    ''' </summary>
+    <Fact>
+    Public Sub NewPivotShowsItsDefaultFieldsInTheDesigner()
+        Dim Shown As String() = Design("Pivot - Activity", "PivotGridControl1", "mnuSelectAll",
+                                       Function(F)
+                                           Dim Cells As DataGridView = CType(Host.Find(Host.Find(F, "pnlPivotControl"), "cells"), DataGridView)
+                                           Dim Fields As String = "Field list: " & (CType(Host.Find(F, "GridEX1PivotFields"), GridEX).RowCount > 0).ToString()
+                                           Return CType(Cells.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) R("Organizer").ToString() & ":" & R("Grand Total").ToString()).Concat({Fields})
+                                       End Function)
+        Assert.Equal({"Alex Reed:1", "Dana Moss:1", "Sam Ortiz:1", "Grand Total:3", "Field list: True"}, Shown)
+    End Sub
+
+    ''' <summary>
+    ''' Chart - Activity's designer, made as the component's double click makes it: its hidden grid, which the date field
+    ''' and argument lists read as it is made, has its (empty) structure (it had none: two errors, and the refresh ran the
+    ''' empty statement of no record managers yet: two more).
+    ''' </summary>
+    <Fact>
+    Public Sub ChartDesignerIsMadeWithItsGridStructured()
+        Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
+        Try
+            Dim Component As DashboardBaseGallanex = Place(App, "Chart - Activity")
+            Using F As New frmDashboardDesigner(Component.GetACTFramework, Component.Preferences, Component.TableName, Component.ConnectionString, Component.SQLString, Component.ComponentID, Component.GetusrDashboardGeneric, Nothing, GallanexEnumorators.DesignModeDashboard.DashboardDesigner, Component.ComponentStyle)
+                Assert.NotNull(CType(Host.Find(F, "GridEX"), GridEX).RootTable)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Chart - Activity's designer with All Dates and all record managers shows the three open activities; with none
+    ''' ticked (Select None) it shows none (it kept the three).
+    ''' </summary>
+    <Fact>
+    Public Sub NoRecordManagerTickedShowsNoRecords()
+        Dim Shown As String() = Design("Chart - Activity", "ChartControl1", "mnuSelectAll",
+                                       Function(F)
+                                           Dim Chart As ChartControl = Host.Find(F, "pnlChartControl").Controls.OfType(Of ChartControl)().First()
+                                           Dim Counts As New List(Of String) From {CType(Chart.DataSource, DataTable).Rows.Count.ToString()}
+                                           Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items("mnuSelectNone").PerformClick()
+                                           Counts.Add(CType(Chart.DataSource, DataTable).Rows.Count.ToString())
+                                           Return Counts
+                                       End Function)
+        Assert.Equal({"3", "0"}, Shown)
+    End Sub
+
+    Private Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
+        App.UIDashboardManager.ShowDashboardView()
+        Dim Toolbox As ComboBox = CType(Host.Find(App.CurrentView, "toolbox"), ComboBox)
+        Toolbox.SelectedItem = Name
+        Return Toolbox.Parent.Controls.OfType(Of DashboardBaseGallanex)().Single()
+    End Function
+
+    ''' <summary>
+    ''' After the logon on the sample data, the component placed and its designer opened by a double click on its control;
+    ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges): All Dates and
+    ''' the record managers' menu item clicked, what the designer shows read, OK.
+    ''' </summary>
+    Private Shared Function Design(ByVal Name As String, ByVal Shown As String, ByVal Managers As String, ByVal InDesigner As Func(Of Form, IEnumerable(Of String))) As String()
+        Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
+        Try
+            Dim Component As DashboardBaseGallanex = Place(App, Name)
+            Dim Found As New List(Of String)
+            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                           Dim Later As New Timer With {.Interval = 1500}
+                                                                           AddHandler Later.Tick, Sub()
+                                                                                                      Later.Stop()
+                                                                                                      Try
+                                                                                                          Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
+                                                                                                          Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString() = "All Dates").Position
+                                                                                                          Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items(Managers).PerformClick()
+                                                                                                          Found.AddRange(InDesigner(F))
+                                                                                                      Finally
+                                                                                                          CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                                                      End Try
+                                                                                                  End Sub
+                                                                           Later.Start()
+                                                                       End Sub))
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, Shown), {EventArgs.Empty})
+            Return Found.ToArray()
+        Finally
+            App.Close()
+        End Try
+    End Function
+
+End Class
