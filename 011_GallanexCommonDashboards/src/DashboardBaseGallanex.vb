@@ -121,6 +121,8 @@ Public Class DashboardBaseGallanex
             If String.IsNullOrEmpty(DateField) Then DateField = _Preferences.GetValue("Filter.CurrentDateField")
             If String.IsNullOrEmpty(statement) Then statement = Gallanex.Common.Data.SQL.GetDashboardSQLStatement(HostFramework, TableName, String.Empty, _Preferences.GetValue("Filter.CurrentDateRange"), _Preferences.GetValue("Filter.FilterString"), String.Empty, _Preferences.GetValue("Filter.RecordManagers"), DateField, _Preferences.GetValue("Filter.CurrentDateRangeStart"), _Preferences.GetValue("Filter.CurrentDateRangeEnd"), _Preferences.GetValue("ACTIVITY.ShowCleared") = "TRUE")
             usrDashboard.SQLSelectStatment = statement
+            ' No record manager ticked gives no statement, which the panel doesn't read: it shows no records.
+            If String.IsNullOrEmpty(statement) AndAlso usrDashboard.Datatable IsNot Nothing Then usrDashboard.Datatable = usrDashboard.Datatable.Clone()
             usrDashboard.RefreshData()
         Catch ex As Exception
             LogError.Write(ex, "DashboardBaseGallanex:RefreshData")

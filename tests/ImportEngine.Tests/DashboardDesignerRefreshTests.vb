@@ -19,12 +19,12 @@ Public Class DashboardDesignerRefreshTests
     ''' </summary>
     <Fact>
     Public Sub NewPivotShowsItsDefaultFieldsInTheDesigner()
-        Dim Shown As String() = Design("Pivot - Activity", "PivotGridControl1", "mnuSelectAll",
+        Dim Shown As String() = Design("Pivot - Activity", "PivotGridControl1", {"mnuSelectAll"},
                                        Function(F)
                                            Dim Cells As DataGridView = CType(Host.Find(Host.Find(F, "pnlPivotControl"), "cells"), DataGridView)
                                            Dim Fields As String = "Field list: " & (CType(Host.Find(F, "GridEX1PivotFields"), GridEX).RowCount > 0).ToString()
                                            Return CType(Cells.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(R) R("Organizer").ToString() & ":" & R("Grand Total").ToString()).Concat({Fields})
-                                       End Function)
+                                       End Function, Nothing)
         Assert.Equal({"Alex Reed:1", "Dana Moss:1", "Sam Ortiz:1", "Grand Total:3", "Field list: True"}, Shown)
     End Sub
 
@@ -47,20 +47,15 @@ Public Class DashboardDesignerRefreshTests
     End Sub
 
     ''' <summary>
-    ''' Chart - Activity's designer with All Dates and all record managers shows the three open activities; with none
-    ''' ticked (Select None) it shows none (it kept the three).
+    ''' Chart - Activity designed with All Dates and all record managers shows the three open activities, in its designer and
+    ''' after OK; designed again with none ticked (Select None), none in its designer (it kept the three) and after OK.
     ''' </summary>
     <Fact>
     Public Sub NoRecordManagerTickedShowsNoRecords()
-        Dim Shown As String() = Design("Chart - Activity", "ChartControl1", "mnuSelectAll",
-                                       Function(F)
-                                           Dim Chart As ChartControl = Host.Find(F, "pnlChartControl").Controls.OfType(Of ChartControl)().First()
-                                           Dim Counts As New List(Of String) From {CType(Chart.DataSource, DataTable).Rows.Count.ToString()}
-                                           Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items("mnuSelectNone").PerformClick()
-                                           Counts.Add(CType(Chart.DataSource, DataTable).Rows.Count.ToString())
-                                           Return Counts
-                                       End Function)
-        Assert.Equal({"3", "0"}, Shown)
+        Dim Shown As String() = Design("Chart - Activity", "ChartControl1", {"mnuSelectAll", "mnuSelectNone"},
+                                       Function(F) {CType(Host.Find(F, "pnlChartControl").Controls.OfType(Of ChartControl)().First().DataSource, DataTable).Rows.Count.ToString()},
+                                       Function(Component) {CType(CType(Host.Find(Component.GetusrDashboardGeneric, "ChartControl1"), ChartControl).DataSource, DataTable).Rows.Count.ToString()})
+        Assert.Equal({"3", "3", "0", "0"}, Shown)
     End Sub
 
     Private Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
@@ -73,29 +68,33 @@ Public Class DashboardDesignerRefreshTests
     ''' <summary>
     ''' After the logon on the sample data, the component placed and its designer opened by a double click on its control;
     ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges): All Dates and
-    ''' the record managers' menu item clicked, what the designer shows read, OK.
+    ''' the record managers' menu item clicked, what the designer shows read, OK; then what the component shows read;
+    ''' once for each menu item named.
     ''' </summary>
-    Private Shared Function Design(ByVal Name As String, ByVal Shown As String, ByVal Managers As String, ByVal InDesigner As Func(Of Form, IEnumerable(Of String))) As String()
+    Private Shared Function Design(ByVal Name As String, ByVal Shown As String, ByVal Managers As String(), ByVal InDesigner As Func(Of Form, IEnumerable(Of String)), ByVal After As Func(Of DashboardBaseGallanex, IEnumerable(Of String))) As String()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
         Try
             Dim Component As DashboardBaseGallanex = Place(App, Name)
             Dim Found As New List(Of String)
-            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
-                                                                           Dim Later As New Timer With {.Interval = 1500}
-                                                                           AddHandler Later.Tick, Sub()
-                                                                                                      Later.Stop()
-                                                                                                      Try
-                                                                                                          Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
-                                                                                                          Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString() = "All Dates").Position
-                                                                                                          Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items(Managers).PerformClick()
-                                                                                                          Found.AddRange(InDesigner(F))
-                                                                                                      Finally
-                                                                                                          CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
-                                                                                                      End Try
-                                                                                                  End Sub
-                                                                           Later.Start()
-                                                                       End Sub))
-            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, Shown), {EventArgs.Empty})
+            For Each Item As String In Managers
+                Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                               Dim Later As New Timer With {.Interval = 1500}
+                                                                               AddHandler Later.Tick, Sub()
+                                                                                                          Later.Stop()
+                                                                                                          Try
+                                                                                                              Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
+                                                                                                              Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString() = "All Dates").Position
+                                                                                                              Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items(Item).PerformClick()
+                                                                                                              Found.AddRange(InDesigner(F))
+                                                                                                          Finally
+                                                                                                              CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                                                          End Try
+                                                                                                      End Sub
+                                                                               Later.Start()
+                                                                           End Sub))
+                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, Shown), {EventArgs.Empty})
+                If After IsNot Nothing Then Found.AddRange(After(Component))
+            Next
             Return Found.ToArray()
         Finally
             App.Close()
