@@ -67,7 +67,8 @@ Public Class DashboardDesignerRefreshTests
 
     ''' <summary>
     ''' After the logon on the sample data, the component placed and its designer opened by a double click on its control;
-    ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges): All Dates and
+    ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges, and marks itself
+    ''' loaded after that: the rest of the Load runs before the next tick): All Dates and
     ''' the record managers' menu item clicked, what the designer shows read, OK; then what the component shows read;
     ''' once for each menu item named.
     ''' </summary>
@@ -78,8 +79,9 @@ Public Class DashboardDesignerRefreshTests
             Dim Found As New List(Of String)
             For Each Item As String In Managers
                 Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
-                                                                               Dim Later As New Timer With {.Interval = 1500}
+                                                                               Dim Later As New Timer With {.Interval = 150}
                                                                                AddHandler Later.Tick, Sub()
+                                                                                                          If Not CBool(GetType(frmDashboardDesigner).GetField("isFormLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)) Then Return
                                                                                                           Later.Stop()
                                                                                                           Try
                                                                                                               Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
