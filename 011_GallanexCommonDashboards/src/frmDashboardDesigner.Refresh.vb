@@ -15,7 +15,8 @@ Partial Public Class frmDashboardDesigner
     ''' Query builds it. The first records read give the hidden grid its columns, and the date field list its fields.
     ''' With DeferUpdate (the Defer update box) nothing is read: Update Dashboard does it. With no record manager ticked
     ''' (the statement is empty) no records are shown. The pivot gets them only after the designer's Load has given a pivot
-    ''' without data its default fields.
+    ''' without data its default fields. A list's view is left as the designer made it (its Load, settings and layout leave
+    ''' the list alone): the view, made with no ACT! application, reads ACT!'s current lists and records in its refresh.
     ''' </summary>
     Private Sub RefreshDashboard(ByVal DeferUpdate As Boolean)
         If DeferUpdate Then Return
@@ -63,7 +64,6 @@ Partial Public Class frmDashboardDesigner
                 Case GallanexEnumorators.ComponentStyle.Pivot, GallanexEnumorators.ComponentStyle.PivotTable
                     If PivotGridControl1 IsNot Nothing AndAlso isFormLoaded Then PivotGridControl1.DataSource = DataSource
                 Case GallanexEnumorators.ComponentStyle.List, GallanexEnumorators.ComponentStyle.Grid
-                    If usrViewControl1 IsNot Nothing Then usrViewControl1.RefreshList(True)
             End Select
         Catch ex As Exception
             LogError.Write(ex, "frmDashboardDesigner:RefreshDashboard")

@@ -58,6 +58,34 @@ Public Class DashboardDesignerRefreshTests
         Assert.Equal({"3", "3", "0", "0"}, Shown)
     End Sub
 
+    ''' <summary>
+    ''' List - Opportunities' designer, opened by the double click: once loaded, its list view (made with no ACT!
+    ''' application, as the designer makes it) has not been refreshed by the designer's refresh, which read ACT!'s current
+    ''' opportunities and set ACT!'s current opportunity in it (error windows); it shows its columns and no rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ListDesignerLeavesItsViewUnrefreshed()
+        Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
+        Try
+            Dim Component As DashboardBaseGallanex = Place(App, "List - Opportunities")
+            Dim Rows As Integer = -1
+            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                           Dim Later As New Timer With {.Interval = 150}
+                                                                           AddHandler Later.Tick, Sub()
+                                                                                                      If Not CBool(GetType(frmDashboardDesigner).GetField("isFormLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)) Then Return
+                                                                                                      Later.Stop()
+                                                                                                      Rows = CType(Host.Find(Host.Find(F, "pnlDesingerList"), "GridEX"), GridEX).RowCount
+                                                                                                      CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                                                  End Sub
+                                                                           Later.Start()
+                                                                       End Sub))
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, "GridEX1"), {EventArgs.Empty})
+            Assert.Equal(0, Rows)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
     Private Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
         App.UIDashboardManager.ShowDashboardView()
         Dim Toolbox As ComboBox = CType(Host.Find(App.CurrentView, "toolbox"), ComboBox)
