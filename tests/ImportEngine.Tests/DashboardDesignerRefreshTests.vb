@@ -37,7 +37,7 @@ Public Class DashboardDesignerRefreshTests
     Public Sub ChartDesignerIsMadeWithItsGridStructured()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
         Try
-            Dim Component As DashboardBaseGallanex = Place(App, "Chart - Activity")
+            Dim Component As DashboardBaseGallanex = ListDashboardTests.Place(App, "Chart - Activity")
             Using F As New frmDashboardDesigner(Component.GetACTFramework, Component.Preferences, Component.TableName, Component.ConnectionString, Component.SQLString, Component.ComponentID, Component.GetusrDashboardGeneric, Nothing, GallanexEnumorators.DesignModeDashboard.DashboardDesigner, Component.ComponentStyle)
                 Assert.NotNull(CType(Host.Find(F, "GridEX"), GridEX).RootTable)
             End Using
@@ -67,7 +67,7 @@ Public Class DashboardDesignerRefreshTests
     Public Sub ListDesignerLeavesItsViewUnrefreshed()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
         Try
-            Dim Component As DashboardBaseGallanex = Place(App, "List - Opportunities")
+            Dim Component As DashboardBaseGallanex = ListDashboardTests.Place(App, "List - Opportunities")
             Dim Rows As Integer = -1
             Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
                                                                            Dim Later As New Timer With {.Interval = 150}
@@ -86,13 +86,6 @@ Public Class DashboardDesignerRefreshTests
         End Try
     End Sub
 
-    Private Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
-        App.UIDashboardManager.ShowDashboardView()
-        Dim Toolbox As ComboBox = CType(Host.Find(App.CurrentView, "toolbox"), ComboBox)
-        Toolbox.SelectedItem = Name
-        Return Toolbox.Parent.Controls.OfType(Of DashboardBaseGallanex)().Single()
-    End Function
-
     ''' <summary>
     ''' After the logon on the sample data, the component placed and its designer opened by a double click on its control;
     ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges, and marks itself
@@ -103,7 +96,7 @@ Public Class DashboardDesignerRefreshTests
     Private Shared Function Design(ByVal Name As String, ByVal Shown As String, ByVal Managers As String(), ByVal InDesigner As Func(Of Form, IEnumerable(Of String)), ByVal After As Func(Of DashboardBaseGallanex, IEnumerable(Of String))) As String()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
         Try
-            Dim Component As DashboardBaseGallanex = Place(App, Name)
+            Dim Component As DashboardBaseGallanex = ListDashboardTests.Place(App, Name)
             Dim Found As New List(Of String)
             For Each Item As String In Managers
                 Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)

@@ -18,7 +18,7 @@ Public Class ListDashboardTests
     End Function
 
     ''' <summary>The component the host's dashboard view makes when its toolbox name is picked.</summary>
-    Private Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
+    Friend Shared Function Place(ByVal App As Act.UI.ActApplication, ByVal Name As String) As DashboardBaseGallanex
         App.UIDashboardManager.ShowDashboardView()
         Dim Toolbox As ComboBox = CType(Host.Find(App.CurrentView, "toolbox"), ComboBox)
         Toolbox.SelectedItem = Name

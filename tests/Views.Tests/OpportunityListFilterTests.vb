@@ -103,4 +103,44 @@ Public Class OpportunityListFilterTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The whole sales process unticked in the Stage List: no stage is ticked and the list compares the stage with "" (no
+    ''' stage's ID), which finds no opportunity; ticked again, all.
+    ''' </summary>
+    <Fact>
+    Public Sub UntickedProcessListsNoOpportunity()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListFilterTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form
+                Dim List As New UsrViewOpportunityList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.FilterView, GallanexEnumorators.EntityTabMode.Cases)
+                form.Controls.Add(List)
+                form.Show()
+                List.RefreshOpportunityListPlus()
+                Dim Stages As TreeView = StageList(List)
+                Dim Process As TreeNode = Stages.Nodes(0)
+                ' a click on the process's tick: the list refreshes
+                Dim Click = Sub()
+                                Process.Checked = Not Process.Checked
+                                GetType(TreeView).GetMethod("OnAfterCheck", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Stages, {New TreeViewEventArgs(Process, TreeViewAction.ByMouse)})
+                            End Sub
+                Try
+                    Assert.Equal(2, Shown(List).Length)
+                    Click()
+                    Assert.Empty(Shown(List))
+                    Click()
+                    Assert.Equal(2, Shown(List).Length)
+                Finally
+                    ' the ticks are the user's preferences: back to all
+                    If Not Process.Checked Then Click()
+                End Try
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
