@@ -69,17 +69,7 @@ Public Class DashboardDesignerRefreshTests
         Try
             Dim Component As DashboardBaseGallanex = ListDashboardTests.Place(App, "List - Opportunities")
             Dim Rows As Integer = -1
-            Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
-                                                                           Dim Later As New Timer With {.Interval = 150}
-                                                                           AddHandler Later.Tick, Sub()
-                                                                                                      If Not CBool(GetType(frmDashboardDesigner).GetField("isFormLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)) Then Return
-                                                                                                      Later.Stop()
-                                                                                                      Rows = CType(Host.Find(Host.Find(F, "pnlDesingerList"), "GridEX"), GridEX).RowCount
-                                                                                                      CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
-                                                                                                  End Sub
-                                                                           Later.Start()
-                                                                       End Sub))
-            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, "GridEX1"), {EventArgs.Empty})
+            OpenDesigner(Component, "GridEX1", Sub(F) Rows = CType(Host.Find(Host.Find(F, "pnlDesingerList"), "GridEX"), GridEX).RowCount)
             Assert.Equal(0, Rows)
         Finally
             App.Close()
@@ -87,11 +77,31 @@ Public Class DashboardDesignerRefreshTests
     End Sub
 
     ''' <summary>
-    ''' After the logon on the sample data, the component placed and its designer opened by a double click on its control;
-    ''' once the designer has loaded (its Load pumps the window's messages while it binds its date ranges, and marks itself
-    ''' loaded after that: the rest of the Load runs before the next tick): All Dates and
-    ''' the record managers' menu item clicked, what the designer shows read, OK; then what the component shows read;
-    ''' once for each menu item named.
+    ''' The component's designer opened by a double click on its control <paramref name="Shown"/>; once the designer has
+    ''' loaded (its Load pumps the window's messages while it binds its date ranges, and marks itself loaded after that:
+    ''' the rest of the Load runs before the next tick), <paramref name="InDesigner"/> acts on it, then OK.
+    ''' </summary>
+    Private Shared Sub OpenDesigner(ByVal Component As DashboardBaseGallanex, ByVal Shown As String, ByVal InDesigner As Action(Of Form))
+        Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
+                                                                       Dim Later As New Timer With {.Interval = 150}
+                                                                       AddHandler Later.Tick, Sub()
+                                                                                                  If Not CBool(GetType(frmDashboardDesigner).GetField("isFormLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)) Then Return
+                                                                                                  Later.Stop()
+                                                                                                  Try
+                                                                                                      InDesigner(F)
+                                                                                                  Finally
+                                                                                                      CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
+                                                                                                  End Try
+                                                                                              End Sub
+                                                                       Later.Start()
+                                                                   End Sub))
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, Shown), {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' After the logon on the sample data, the component placed and its designer opened (<see cref="OpenDesigner"/>): All
+    ''' Dates and the record managers' menu item clicked, what the designer shows read, OK; then what the component shows
+    ''' read; once for each menu item named.
     ''' </summary>
     Private Shared Function Design(ByVal Name As String, ByVal Shown As String, ByVal Managers As String(), ByVal InDesigner As Func(Of Form, IEnumerable(Of String)), ByVal After As Func(Of DashboardBaseGallanex, IEnumerable(Of String))) As String()
         Dim App As Act.UI.ActApplication = Host.Start(GetType(DashboardChartActivity), Host.SampleCopy())
@@ -99,23 +109,12 @@ Public Class DashboardDesignerRefreshTests
             Dim Component As DashboardBaseGallanex = ListDashboardTests.Place(App, Name)
             Dim Found As New List(Of String)
             For Each Item As String In Managers
-                Host.OnWindows("frmDashboardDesigner", New Action(Of Form)(Sub(F)
-                                                                               Dim Later As New Timer With {.Interval = 150}
-                                                                               AddHandler Later.Tick, Sub()
-                                                                                                          If Not CBool(GetType(frmDashboardDesigner).GetField("isFormLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)) Then Return
-                                                                                                          Later.Stop()
-                                                                                                          Try
-                                                                                                              Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
-                                                                                                              Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString() = "All Dates").Position
-                                                                                                              Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items(Item).PerformClick()
-                                                                                                              Found.AddRange(InDesigner(F))
-                                                                                                          Finally
-                                                                                                              CType(Host.Find(F, "uiBtnOK"), Button).PerformClick()
-                                                                                                          End Try
-                                                                                                      End Sub
-                                                                               Later.Start()
-                                                                           End Sub))
-                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Host.Find(Component.GetusrDashboardGeneric, Shown), {EventArgs.Empty})
+                OpenDesigner(Component, Shown, Sub(F)
+                                                   Dim Ranges As GridEX = CType(Host.Find(F, "GridEX_DateRange"), GridEX)
+                                                   Ranges.Row = Ranges.GetRows().First(Function(R) CType(R.DataRow, GridExFunctions.myGridEXFormatCondition).Key.ToString() = "All Dates").Position
+                                                   Host.Find(F, "GridEX_AvailUsers").ContextMenuStrip.Items(Item).PerformClick()
+                                                   Found.AddRange(InDesigner(F))
+                                               End Sub)
                 If After IsNot Nothing Then Found.AddRange(After(Component))
             Next
             Return Found.ToArray()

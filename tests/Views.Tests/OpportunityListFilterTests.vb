@@ -42,11 +42,15 @@ Public Class OpportunityListFilterTests
         Return Nothing
     End Function
 
-    ''' <summary>A click on the tick of a stage of the Stage List: the list refreshes.</summary>
-    Private Shared Sub ClickStage(ByVal Stages As TreeView, ByVal Stage As String)
-        Dim Node As TreeNode = Stages.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(N) N.Text = Stage)
+    ''' <summary>A click on the tick of a node of the Stage List (the process or a stage): the list refreshes.</summary>
+    Private Shared Sub ClickNode(ByVal Stages As TreeView, ByVal Node As TreeNode)
         Node.Checked = Not Node.Checked
         GetType(TreeView).GetMethod("OnAfterCheck", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Stages, {New TreeViewEventArgs(Node, TreeViewAction.ByMouse)})
+    End Sub
+
+    ''' <summary>A click on the tick of a stage of the Stage List: the list refreshes.</summary>
+    Private Shared Sub ClickStage(ByVal Stages As TreeView, ByVal Stage As String)
+        ClickNode(Stages, Stages.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(N) N.Text = Stage))
     End Sub
 
     <Fact>
@@ -122,20 +126,15 @@ Public Class OpportunityListFilterTests
                 List.RefreshOpportunityListPlus()
                 Dim Stages As TreeView = StageList(List)
                 Dim Process As TreeNode = Stages.Nodes(0)
-                ' a click on the process's tick: the list refreshes
-                Dim Click = Sub()
-                                Process.Checked = Not Process.Checked
-                                GetType(TreeView).GetMethod("OnAfterCheck", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Stages, {New TreeViewEventArgs(Process, TreeViewAction.ByMouse)})
-                            End Sub
                 Try
                     Assert.Equal(2, Shown(List).Length)
-                    Click()
+                    ClickNode(Stages, Process)
                     Assert.Empty(Shown(List))
-                    Click()
+                    ClickNode(Stages, Process)
                     Assert.Equal(2, Shown(List).Length)
                 Finally
                     ' the ticks are the user's preferences: back to all
-                    If Not Process.Checked Then Click()
+                    If Not Process.Checked Then ClickNode(Stages, Process)
                 End Try
             End Using
         Finally
