@@ -4,9 +4,30 @@ Imports Gallanex.Custom.DPIFixer
 
 ''' <summary>
 ''' 030 DPIFixer in the host: its registration check at logon (the registration stand-in refuses, so
-''' the registration window shows), then the layout font it gives the windows that open.
+''' the registration window shows, whatever the machine's registration), then the layout font it gives the windows that open.
 ''' </summary>
 Public Class DPIFixerTests
+    Implements IDisposable
+
+    ' The plug-in's registration record is machine-wide, and a try at the program may have registered the trial
+    ' there: it is put aside so that the test starts unregistered, and put back as it was found.
+    Private ReadOnly Record As String = Registration.GetRegistrationDataPath(AssemblyInfo.FileNamePlugin) & "RegistrationData.xml"
+    Private ReadOnly Found As Byte()
+
+    Public Sub New()
+        If File.Exists(Record) Then
+            Found = File.ReadAllBytes(Record)
+            File.Delete(Record)
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Found IsNot Nothing Then
+            File.WriteAllBytes(Record, Found)
+        ElseIf File.Exists(Record) Then
+            File.Delete(Record)
+        End If
+    End Sub
 
     <Fact>
     Public Sub AfterTheRegistrationWindowNewWindowsGetTheLayoutFont()
