@@ -21,10 +21,20 @@ status=0
 log=$(mktemp)
 # One X server for all test projects (one started for each could take the display number of the last one while
 # that was still closing, and the tests found no display). A test project that hangs fails after 25 minutes instead
-# of holding up the whole run.
+# of holding up the whole run. Mono's test host now and then ends in a native crash ("double free or corruption",
+# seen in Plugins' DYMO label tests) and may hang in its crash handler: a test host with no test ending for 5 minutes
+# is stopped and the test it was running named; a project whose run was aborted so runs once more, and that run counts.
 xvfb-run -a bash -c 'set -o pipefail; status=0
   for proj in tests/*/*.??proj; do
-    timeout 1500 dotnet test "$proj" -v q --nologo 2>&1 | tee -a "$0" || status=1
+    for try in 1 2; do
+      out=$(mktemp)
+      timeout 1500 dotnet test "$proj" -v q --nologo --blame-hang-timeout 5m --blame-hang-dump-type none 2>&1 | tee "$out"
+      rc=$?
+      if [ $try = 1 ] && grep -q "Test Run Aborted" "$out"; then echo "$proj: the test run was aborted; it runs once more."; rm -f "$out"; continue; fi
+      cat "$out" >> "$0"; rm -f "$out"
+      [ $rc = 0 ] || status=1
+      break
+    done
   done
   exit $status' "$log" || status=1
 # One closing line over all test projects.
