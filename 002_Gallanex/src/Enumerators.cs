@@ -349,8 +349,8 @@ public static class Enumerators
     }
 
     /// <summary>
-    /// Unlike ImageExportOptions, there is no null check here, and IMGFormat is cast directly
-    /// instead of being mapped through the format switch.
+    /// Unlike ImageExportOptions, there is no null check here; IMGFormat is mapped through the
+    /// format switch in ImageExportOptions.
     /// </summary>
     public static ImageExportOptions ImgExportOptions(DataRow StartupRow)
     {
@@ -358,7 +358,7 @@ public static class Enumerators
         try
         {
             imgOptions.ExportMode = (ImageExportMode)Conversions.ToInteger(StartupRow["IMGExportMode"]);
-            imgOptions.Format = (DXImageFormat)StartupRow["IMGFormat"];
+            imgOptions.Format = ImageExportOptions(StartupRow).Format;
             imgOptions.Resolution = Conversions.ToInteger(StartupRow["IMGResolution"]);
         }
         catch (Exception ex)

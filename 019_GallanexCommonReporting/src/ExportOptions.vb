@@ -312,14 +312,14 @@ Public Class ExportOptions
         Return xlsex
     End Function
     ''' <summary>
-    ''' The row must not be Nothing. IMGFormat is assigned as stored, without the index mapping that
-    ''' ImageExportOptions applies, so it must already convert to ImageFormat.
+    ''' The row must not be Nothing. IMGFormat is mapped through the index mapping that
+    ''' ImageExportOptions applies.
     ''' </summary>
     Public Shared Function ImgExportOptions(ByVal StartupRow As DataRow) As ImageExportOptions
         Dim imgex As New ImageExportOptions
         Try
             imgex.ExportMode = StartupRow("IMGExportMode")
-            imgex.Format = StartupRow("IMGFormat")
+            imgex.Format = ImageExportOptions(StartupRow).Format
             imgex.Resolution = StartupRow("IMGResolution")
         Catch ex As Exception
             Throw ex
