@@ -121,25 +121,24 @@ namespace Gallanex.AI.ActData
                 string daysInPastAttachedNoteString = preferencesAI.GetValue(HelpersACTData.ACTTableName.TBL_NOTE.ToString() + ".SEND.ATTACHED.NOTES.DAYSINPAST");
                 int daysInPastAttachedNotes = 7; // default
                 // TryParse writes 0 into the out variable when parsing fails, so an empty or
-                // non-numeric preference yields 0 rather than the 7 set above, and the date window
-                // then starts today.
-                int.TryParse(daysInPastAttachedNoteString, out daysInPastAttachedNotes);
+                // non-numeric preference restores the default of 7 afterwards.
+                if (!int.TryParse(daysInPastAttachedNoteString, out daysInPastAttachedNotes)) daysInPastAttachedNotes = 7;
 
                 string daysInPastAttachedHistoryString = preferencesAI.GetValue(HelpersACTData.ACTTableName.TBL_HISTORY.ToString() + ".SEND.ATTACHED.HISTORIES.DAYSINPAST");
                 int daysInPastAttachedHistories = 7; // default
-                int.TryParse(daysInPastAttachedHistoryString, out daysInPastAttachedHistories);
+                if (!int.TryParse(daysInPastAttachedHistoryString, out daysInPastAttachedHistories)) daysInPastAttachedHistories = 7;
 
                 string daysInPastAttachedNotesString = preferencesAI.GetValue(HelpersACTData.ACTTableName.TBL_NOTE.ToString() + ".SEND.ATTACHED.NOTES.DAYSINPAST");
                 int daysInPastAttachedNotes2 = 7; // default
                 // Reads the NOTE days-in-past key again, so the activity window below follows the
                 // notes setting, not a setting of its own.
-                int.TryParse(daysInPastAttachedNotesString, out daysInPastAttachedNotes2);
+                if (!int.TryParse(daysInPastAttachedNotesString, out daysInPastAttachedNotes2)) daysInPastAttachedNotes2 = 7;
 
                 string daysInPastAttachedOpportunityString = preferencesAI.GetValue(HelpersACTData.ACTTableName.TBL_OPPORTUNITY.ToString() + ".SEND.ATTACHED.OPPORTUNITIES.DAYSINPAST");
                 int daysInPastAttachedOpportunities = 7; // default
                 // Math.Abs is applied where this is used, so a negative preference such as -30
                 // still means 30 days back.
-                int.TryParse(daysInPastAttachedOpportunityString, out daysInPastAttachedOpportunities);
+                if (!int.TryParse(daysInPastAttachedOpportunityString, out daysInPastAttachedOpportunities)) daysInPastAttachedOpportunities = 7;
 
 
                 // These two are fixed at false, so the groups and reminders sections below never
