@@ -459,6 +459,8 @@ public class Value
 				return decimal.Zero;
 			// The one kept separator is read with the current culture, so in an en-US culture
 			// "1,5" parses as 15.
+			if (decimal.TryParse(value1.ToString(), NumberStyles.Number, CultureInfo.CurrentCulture, out decimal parsedValue))
+				return parsedValue;
 			return Convert.ToDecimal(Gallanex.AI.Common.HelpersStrings.StripNonNumeric(value1.ToString()));
 		}
 		catch (Exception)
