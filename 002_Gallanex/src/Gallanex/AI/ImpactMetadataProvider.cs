@@ -144,15 +144,14 @@ namespace Gallanex.AI
             foreach (var r in relationships)
             {
                 // Each call gets its own used set, so aliases are never deduplicated across
-                // relationships. The bridge alias is just the first two letters of the bridge
-                // table name, lower-cased, and BridgeTable needs at least two characters or
-                // Substring throws.
+                // relationships. The bridge alias is the whole bridge table name, lower-cased, so
+                // each bridge gets its own alias, distinct from the short entity aliases.
                 string parentAlias = GetAlias(r.ParentEntity);
                 string childAlias = GetAlias(r.ChildEntity);
 
                 if (r.IsManyToMany)
                 {
-                    string bridgeAlias = r.BridgeTable.Substring(0, 2).ToLower();
+                    string bridgeAlias = r.BridgeTable.ToLower();
 
                     sb.AppendLine($"{r.ParentEntity} → {r.ChildEntity}:");
 
