@@ -110,7 +110,16 @@ namespace Gallanex.AI
                                         ACTIVITY FIELD DEFINITIONS
                                         ------------------------------------------------------------
                                         {activityRules}
-                                        {activityRules}dupli
+
+                                        ------------------------------------------------------------
+                                        NOTE FIELD DEFINITIONS
+                                        ------------------------------------------------------------
+                                        {noteRules}
+
+                                        ------------------------------------------------------------
+                                        HISTORY FIELD DEFINITIONS
+                                        ------------------------------------------------------------
+                                        {historyRules}
                                     ";
 
             var defaultEntityContext = BuildDefaultEntityContext(defaultEntity);
@@ -351,9 +360,15 @@ namespace Gallanex.AI
                         });
 
                     }
-                    catch
+                    catch (OpenAiException)
                     {
-                        throw new OpenAiException("childQueries failed.", responseJson, (string)null);
+                        throw;
+                    }
+                    catch (Exception exChild)
+                    {
+                        var childEx = new OpenAiException("childQueries failed.", responseJson, userPrompt);
+                        childEx.DiagnosticDetails = exChild.ToString();
+                        throw childEx;
                     }
                 }
             }
@@ -563,9 +578,17 @@ namespace Gallanex.AI
             var response = await _httpClient.PostAsync("responses", content, cancellationToken);
             var json = await response.Content.ReadAsStringAsync();
 
+            if (!response.IsSuccessStatusCode)
+                throw new OpenAiException("OpenAI error:", json, userPrompt);
+
             var obj = JObject.Parse(json);
 
-            var output = obj["output"]?[0]?["content"]?[0]?["text"]?.ToString();
+            var output = obj["output"]?
+                            .SelectMany(o => o["content"] ?? new JArray())
+                            .FirstOrDefault(c => c["type"]?.ToString() == "output_text")?["text"]?.ToString();
+
+            if (string.IsNullOrWhiteSpace(output))
+                throw new OpenAiException("OpenAI returned empty response", json, userPrompt);
 
             output = StripCodeFences(output);
 
