@@ -155,9 +155,14 @@ namespace Gallanex.AI
                         // The plaintext is never longer than the ciphertext, so a buffer of the
                         // ciphertext length is always big enough.
                         byte[] decryptedBytes = new byte[cipherTextBytes.Length];
-                        // A single Read call; the returned count, not the buffer length, bounds
+                        // Read until the stream ends; the total count, not the buffer length, bounds
                         // the decoded text.
-                        int decryptedByteCount = cryptoStream.Read(decryptedBytes, 0, decryptedBytes.Length);
+                        int decryptedByteCount = 0;
+                        int read;
+                        while ((read = cryptoStream.Read(decryptedBytes, decryptedByteCount, decryptedBytes.Length - decryptedByteCount)) > 0)
+                        {
+                            decryptedByteCount += read;
+                        }
                         return Encoding.UTF8.GetString(decryptedBytes, 0, decryptedByteCount);
                     }
                 }
