@@ -202,8 +202,7 @@ namespace Gallanex.AI.Reports
                 // not found.".
                 AiInitParentBand(aiReportResult.TableName, report, MultiColumnMode, MultiColumnLayout, MultiColumnCount, MultiColumnSpacing, MultiColumnWidth, ApplyOddEvenStyle, lv_AddCaption, flexibleLayout);
 
-                // Child detail reports are added before the parent fields are filled in, so
-                // AddReportFooter finds the first child band and puts the totals footer inside it.
+                // Child detail reports are added before the parent fields are filled in.
                 BuildDetailBands(hostApplication, report, null, aiReportResult, lv_AddCaption, flexibleLayout, lv_addBookmark);
 
                 // Key columns are removed from the displayed, grouped and sorted lists. Sorting
@@ -566,7 +565,7 @@ namespace Gallanex.AI.Reports
                         {
                             Name = "GroupHeader_" + fieldName,
                             HeightF = 25,
-                            Level = i
+                            Level = groupColumns.Count - 1 - i
                         };
                         groupHeader.GroupFields.Add(new GroupField(fieldName));
 
@@ -830,8 +829,8 @@ namespace Gallanex.AI.Reports
         }
 
         /// <summary>
-        /// Adds a grand-totals row under the first child DetailReportBand when there is one, and to
-        /// the report itself when there is none.
+        /// Adds a grand-totals row for the parent columns to the report itself, whether or not
+        /// child DetailReportBands exist.
         /// </summary>
         public static void AddReportFooter(Act.UI.ActApplication hostApplication, XtraReportAi report, string columns, bool autoExpandColumns)
         {
@@ -847,9 +846,9 @@ namespace Gallanex.AI.Reports
 
                 // --- Detect nested child detail ---
                 DetailReportBand childDetail = report.Bands.OfType<DetailReportBand>().FirstOrDefault();
-                // Only the first DetailReportBand is used. With several children, the totals sit
-                // under the first child only.
-                Band parentBand = childDetail != null ? (Band)childDetail : report; // fallback to report itself
+                // The totals summarize the parent columns, so they stay in the report's own footer
+                // even when child bands exist.
+                Band parentBand = report;
 
                 // --- ReportFooterBand for child footers ---
                 ReportFooterBand footerBand = new ReportFooterBand
@@ -921,7 +920,7 @@ namespace Gallanex.AI.Reports
                 if (autoExpandColumns)
                     footerBand.WidthF = usableWidth;
 
-                // --- Add footer into the actual parent band that contains the child detail ---
+                // --- Add footer to the report so it totals the parent rows ---
                 if (parentBand is DetailReportBand parent)
                 {
                     parent.Bands.Add(footerBand);
@@ -1455,16 +1454,16 @@ namespace Gallanex.AI.Reports
             return t;
         }
         // --- Band styles ---
-        private static XRControlStyle StyleParentHeader = new XRControlStyle();
-        private static XRControlStyle StyleParentRow = new XRControlStyle();
-        private static XRControlStyle StyleParentOdd = new XRControlStyle();
-        private static XRControlStyle StyleParentEven = new XRControlStyle();
-        private static XRControlStyle StyleChildHeader = new XRControlStyle();
-        private static XRControlStyle StyleChildRow = new XRControlStyle();
-        private static XRControlStyle StyleChildOdd = new XRControlStyle();
-        private static XRControlStyle StyleChildEven = new XRControlStyle();
-        private static XRControlStyle StyleFooter = new XRControlStyle();
-        private static XRControlStyle StyleFooterGroup = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleParentHeader = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleParentRow = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleParentOdd = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleParentEven = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleChildHeader = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleChildRow = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleChildOdd = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleChildEven = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleFooter = new XRControlStyle();
+        [ThreadStatic] private static XRControlStyle StyleFooterGroup = new XRControlStyle();
         private static void ApplyBaseStyle(Color backColor, Color foreColor, Color headerBack, Color border, Font font = null)
         {
             // A null font defaults to Segoe UI 9 regular.
@@ -1528,6 +1527,16 @@ namespace Gallanex.AI.Reports
         {
             // Cells refer to styles by these names, so they must match the StyleName strings used
             // in the builders.
+            StyleParentHeader = new XRControlStyle();
+            StyleParentRow = new XRControlStyle();
+            StyleParentOdd = new XRControlStyle();
+            StyleParentEven = new XRControlStyle();
+            StyleChildHeader = new XRControlStyle();
+            StyleChildRow = new XRControlStyle();
+            StyleChildOdd = new XRControlStyle();
+            StyleChildEven = new XRControlStyle();
+            StyleFooter = new XRControlStyle();
+            StyleFooterGroup = new XRControlStyle();
             StyleParentHeader.Name = "StyleParentHeader";
             StyleParentRow.Name = "StyleParentRow";
             StyleParentOdd.Name = "StyleParentOdd";
@@ -1657,7 +1666,7 @@ namespace Gallanex.AI.Reports
             {
                 StyleParentHeader, StyleParentRow, StyleParentOdd, StyleParentEven,
                 StyleChildHeader, StyleChildRow, StyleChildOdd, StyleChildEven,
-                StyleFooter
+                StyleFooter, StyleFooterGroup
             });
         }
         /// <summary>
@@ -1731,12 +1740,13 @@ namespace Gallanex.AI.Reports
             if (string.IsNullOrWhiteSpace(sql))
                 return "";
 
-            // The first SELECT and the first FROM anywhere in the text are used, including ones
-            // inside a subquery or inside a longer word. The span between them is split on every
+            // The first SELECT and the first whole-word FROM after it are used, including ones
+            // inside a subquery. The span between them is split on every
             // comma, because parentheses are not tracked here, unlike SplitSelectList.
             string upper = sql.ToUpper();
             int selectPos = upper.IndexOf("SELECT");
-            int fromPos = upper.IndexOf("FROM");
+            System.Text.RegularExpressions.Match fromMatch = selectPos < 0 ? null : new System.Text.RegularExpressions.Regex(@"\bFROM\b").Match(upper, selectPos + 6);
+            int fromPos = fromMatch != null && fromMatch.Success ? fromMatch.Index : -1;
 
             if (selectPos < 0 || fromPos < 0)
                 return "";
@@ -1827,6 +1837,9 @@ namespace Gallanex.AI.Reports
         {
             try
             {
+                // No table name means CONTACT, the table CreateAiReport binds the report to then.
+                TableName = TableName ?? "CONTACT";
+
                 System.Data.DataTable dtField = Gallanex.AI.data.ActConnectionManager.GetACTDataFieldByFunctionColumn(hostApplication, TableName, Fieldname);
 
                 // The owning table is searched first, then the fixed list in order, and the first
@@ -1853,7 +1866,7 @@ namespace Gallanex.AI.Reports
                 if (dtField.Rows.Count == 0)
                 {
                     // As a last resort a table-name prefix is stripped. With table CONTACT,
-                    // "CONTACTNAME" is retried as "NAME". This step assumes TableName is non-null.
+                    // "CONTACTNAME" is retried as "NAME".
                     if (Fieldname.ToUpper().StartsWith(TableName.ToUpper()))
                     {
                         string column = Fieldname.Substring(TableName.Length).Trim();  // removes the table name prefix
