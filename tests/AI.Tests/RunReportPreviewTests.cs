@@ -43,5 +43,47 @@ namespace AI.Tests
             });
             Assert.Equal(new[] { "FULLNAME,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Lee Carter,Riverton", "Pat Nguyen,Lakeside", "Sam Ortiz,Riverton" }, lines);
         }
+
+        /// <summary>A saved AI report's .ai definition loaded on the sample database, as the preview loads it; its data set.</summary>
+        private static System.Data.DataSet LoadAiData(string ai)
+        {
+            string data = Path.Combine(Path.GetTempPath(), "act-" + System.Guid.NewGuid().ToString("N"), "sample.xml");
+            Directory.CreateDirectory(Path.GetDirectoryName(data));
+            File.Copy(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), data);
+            string repx = Path.Combine(Path.GetDirectoryName(data), "Report.repx");
+            File.WriteAllText(repx + ".ai", ai);
+            using (var app = new Act.UI.ActApplication())
+            {
+                app.Show();
+                app.Logon(data, "Alex Reed", "");
+                var report = new Gallanex.AI.Reports.XtraReportAi();
+                report.LoadAiFromFile(repx, app.ActFramework.CurrentACTOLEDB2, app.ActFramework.CurrentDatabase);
+                return (System.Data.DataSet)report.DataSource;
+            }
+        }
+
+        /// <summary>
+        /// The Springfield contacts with their opportunities as a child query: the sample's opportunities belong to
+        /// contacts of other cities, and the report still loads, its contacts with no opportunity rows under them.
+        /// </summary>
+        [Fact]
+        public void ChildRowsWithoutTheirParentDoNotFailTheRefresh()
+        {
+            System.Data.DataSet ds = LoadAiData("{\"TableName\":\"CONTACT\",\"Select\":\"c.[CONTACTID], c.[FULLNAME]\",\"From\":\"CONTACT c\"," +
+                "\"BaseWhere\":\"c.[BUSINESS_CITY] = 'Springfield'\",\"OrderBy\":\"c.[FULLNAME]\",\"Fields\":[{\"Name\":\"FULLNAME\"}]," +
+                "\"Children\":[{\"Name\":\"Opportunities\",\"Sql\":\"SELECT o.[CONTACTID], o.[NAME] FROM OPPORTUNITY o\",\"ParentKey\":\"CONTACTID\",\"ChildKey\":\"CONTACTID\"}]}");
+            Assert.Equal(new[] { "Alex Reed", "Dana Moss" }, ds.Tables["CONTACT"].Rows.Cast<System.Data.DataRow>().Select(r => r["FULLNAME"].ToString()));
+            Assert.Equal(2, ds.Tables["Opportunities"].Rows.Count);
+            Assert.All(ds.Tables["CONTACT"].Rows.Cast<System.Data.DataRow>(), r => Assert.Empty(r.GetChildRows("CONTACT_Opportunities")));
+        }
+
+        /// <summary>A report whose criteria compare with an e-mail address lists the contact of that address.</summary>
+        [Fact]
+        public void AnEmailAddressInTheCriteriaIsKept()
+        {
+            System.Data.DataSet ds = LoadAiData("{\"TableName\":\"CONTACT\",\"Select\":\"c.[FULLNAME]\",\"From\":\"CONTACT c\"," +
+                "\"BaseWhere\":\"c.[BUSINESS_EMAIL] = 'lee@example.org'\",\"Fields\":[{\"Name\":\"FULLNAME\"}]}");
+            Assert.Equal(new[] { "Lee Carter" }, ds.Tables["CONTACT"].Rows.Cast<System.Data.DataRow>().Select(r => r["FULLNAME"].ToString()));
+        }
     }
 }

@@ -98,19 +98,19 @@ namespace Gallanex.AI.Reports
 
         public void ApplyGroupDetailVisibility()
         {
-            // Detail band — show only when grouping is off or the toggle is on
+            // Detail band — show only when details are not hidden and grouping is off or the toggle is on
             var detailBand = Bands[BandKind.Detail] as DetailBand;
             if (detailBand == null) return;
 
             bool isGrouped = AiResult != null && !string.IsNullOrWhiteSpace(AiResult.GroupBy);
-            detailBand.Visible = !isGrouped || _ShowGroupDetails;
+            detailBand.Visible = !_HideDetails && (!isGrouped || _ShowGroupDetails);
 
-            // GroupHeader and GroupFooter bands — always show when AI wants a grouped report
+            // GroupHeader and GroupFooter bands show unless HideHeaderFooter is on; GroupFooter bands only in a grouped report
             foreach (GroupHeaderBand gh in Bands.OfType<GroupHeaderBand>())
-                gh.Visible = true;
+                gh.Visible = !_HideHeaderFooter;
 
             foreach (GroupFooterBand gf in Bands.OfType<GroupFooterBand>())
-                gf.Visible = isGrouped;
+                gf.Visible = isGrouped && !_HideHeaderFooter;
         }
 
         #endregion
@@ -422,11 +422,12 @@ namespace Gallanex.AI.Reports
             {
                 string val = $"'{CurrentContactID.Value}'";
                 sql = Regex.Replace(sql, @"@CURRENT_?CONTACTID\b", val, RegexOptions.IgnoreCase);
-                sql = Regex.Replace(sql, @"@CONTACTID\b", val, RegexOptions.IgnoreCase);
+                sql = Regex.Replace(sql, @"@{1,2}CONTACTID\b", val, RegexOptions.IgnoreCase);
             }
 
             // Catch-all: anything still unresolved becomes NULL so SQL is always valid
-            sql = Regex.Replace(sql, @"@\w+", "NULL", RegexOptions.IgnoreCase);
+            sql = Regex.Replace(sql, @"'(?:[^']|'')*'|@\w+",
+                m => m.Value.StartsWith("'") ? m.Value : "NULL", RegexOptions.IgnoreCase);
 
             return sql;
         }
@@ -526,7 +527,8 @@ namespace Gallanex.AI.Reports
                     dataSet.Relations.Add(
                         $"{master.TableName}_{child.Name}",
                         master.Columns[child.ParentKey],
-                        childDt.Columns[child.ChildKey]
+                        childDt.Columns[child.ChildKey],
+                        false
                     );
                 }
 
@@ -878,12 +880,18 @@ namespace Gallanex.AI.Reports
 
             var parts = AiResult.From.Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries);
 
-            // FROM CONTACTS C
-            if (parts.Length >= 2)
-                return parts.Last();
+            string[] joinWords = { "JOIN", "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "OUTER", "ON", "WHERE" };
 
-            // fallback: first letter of table
-            return parts[0].Substring(0, 1).ToLower();
+            // FROM CONTACTS AS C
+            if (parts.Length >= 3 && parts[1].Equals("AS", StringComparison.OrdinalIgnoreCase))
+                return parts[2];
+
+            // FROM CONTACTS C
+            if (parts.Length >= 2 && !joinWords.Contains(parts[1].ToUpperInvariant()))
+                return parts[1];
+
+            // fallback: the table name itself
+            return parts[0];
         }
 
 
