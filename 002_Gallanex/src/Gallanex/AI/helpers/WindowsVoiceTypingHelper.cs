@@ -242,7 +242,7 @@ namespace Gallanex.AI.helpers
 
                     try
                     {
-                        if (parentForm != null && !parentForm.IsDisposed)
+                        if (parentForm != null && !parentForm.IsDisposed && originalCancelButton != null)
                         {
                             parentForm.CancelButton = originalCancelButton;
                         }
@@ -304,19 +304,8 @@ namespace Gallanex.AI.helpers
             if (_processingVoiceCommandText)
                 return;
 
-            // The flag is set before the check that itself returns when the flag is set, so a
-            // check started from here returns at once; only the TextChanged path reaches the
-            // command detection.
-            _processingVoiceCommandText = true;
-
-            try
-            {
-                CheckForTypedVoiceCommand();
-            }
-            finally
-            {
-                _processingVoiceCommandText = false;
-            }
+            // The check sets and clears the flag itself while a command is pending.
+            CheckForTypedVoiceCommand();
         }
 
         private void CheckForTypedVoiceCommand()
@@ -565,7 +554,7 @@ namespace Gallanex.AI.helpers
             // This list must stay in step with the three patterns above, or a detected command
             // would stay in the text.
             string cleanedText = Regex.Replace(
-                text,
+                text.TrimEnd(),
                 @"(?i)(?:\s|^)(send\s+(prompt|promtp)|submit\s+(prompt|promtp)|run\s+(prompt|promtp)|update\s+(prompt|promtp)|generate\s+script|regenerate\s+script|clear\s+(prompt|promtp)|erase\s+(prompt|promtp)|reset\s+(prompt|promtp)|stop\s+dictation|stop\s+listening|cancel\s+dictation|close\s+dictation)\s*[\.\!\?]*$",
                 string.Empty);
 
