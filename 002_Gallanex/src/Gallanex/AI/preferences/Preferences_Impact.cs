@@ -366,10 +366,10 @@ namespace Gallanex.AI.preferences
 
             value ??= string.Empty;
 
+            bool changed = false;
+
             try
             {
-
-                bool changed = false;
 
                 DataTable table = GetConfigTable();
 
@@ -427,7 +427,11 @@ namespace Gallanex.AI.preferences
                     throw rx;
                 }
 
-                throw ex;
+                // Only a failed save is made good by the retry; an error before the save is passed on.
+                if (!changed)
+                    throw ex;
+
+                return value;
             }
         }
 
