@@ -117,12 +117,10 @@ public class ButtonLayoutInfo
             // Text that is not valid Base64 makes this throw FormatException instead of returning
             // null.
             byte[] imageBytes = Convert.FromBase64String(ButtonImageBase64);
-            using (MemoryStream ms = new MemoryStream(imageBytes))
-            {
-                // The stream is disposed when the getter returns, while GDI+ images loaded from a
-                // stream generally need that stream open for later use.
-                return Image.FromStream(ms);
-            }
+            // The stream is left open for the image's lifetime, since GDI+ images loaded from a
+            // stream generally need that stream open for later use.
+            MemoryStream ms = new MemoryStream(imageBytes);
+            return Image.FromStream(ms);
         }
         set
         {
@@ -155,10 +153,8 @@ public class ButtonLayoutInfo
                 return null;
 
             byte[] imageBytes = Convert.FromBase64String(PreviewImageBase64);
-            using (MemoryStream ms = new MemoryStream(imageBytes))
-            {
-                return Image.FromStream(ms);
-            }
+            MemoryStream ms = new MemoryStream(imageBytes);
+            return Image.FromStream(ms);
         }
         set
         {
