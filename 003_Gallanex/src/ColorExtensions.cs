@@ -48,6 +48,7 @@ public static class ColorExtensions
                 GraphicsUnit.Pixel,
                 attrs);
         }
+        attrs.Dispose();
 
         return dest;
     }
