@@ -33,7 +33,7 @@ namespace CustomAIControls
             // Layout and appearance
             using (Stream s = typeof(ButtonAI).Assembly.GetManifestResourceStream("ReportMode_16x16.png"))
             {
-                if (s != null) ImageOptions.Image = System.Drawing.Image.FromStream(s);
+                if (s != null) using (System.Drawing.Image img = System.Drawing.Image.FromStream(s)) ImageOptions.Image = new System.Drawing.Bitmap(img);
             }
 
 
