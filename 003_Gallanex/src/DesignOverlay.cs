@@ -215,6 +215,8 @@ public class DesignOverlay : Panel
         {
             var layout = (ButtonLayout)serializer.Deserialize(reader);
 
+            SelectButton(null);
+
             // Remove existing buttons
             foreach (var b in designButtons.ToList())
             {
@@ -232,7 +234,9 @@ public class DesignOverlay : Panel
 
                 EnableDragResize(ctrl);
                 designButtons.Add(ctrl);
-                Controls.Add(ctrl);
+                Control parent = info.EventType == Enumerators.AiDesignMode.Toolbar ? (Control)pnlToolbarZone
+                    : info.EventType == Enumerators.AiDesignMode.Timed ? (Control)pnlTimedZone : this;
+                parent.Controls.Add(ctrl);
             }
         }
 
@@ -476,6 +480,7 @@ public class DesignOverlay : Panel
     {
         if (selectedButton == null) return;
         clipboardButton = selectedButton.CreateLayoutInfoFromButton();
+        SaveUndoState();
         RemoveSelectedButton();
     }
 
@@ -488,7 +493,7 @@ public class DesignOverlay : Panel
         ctrl.Top = (selectedButton != null ? selectedButton.Top + ZoneLockPadding : 50);
         EnableDragResize(ctrl);
         designButtons.Add(ctrl);
-        Controls.Add(ctrl);
+        (selectedButton?.Parent ?? this).Controls.Add(ctrl);
         SelectButton(ctrl);
     }
 
@@ -704,7 +709,7 @@ public class DesignOverlay : Panel
             var LayoutName = HostApplication.UILayoutDesignerManager.GetCurrentLayout(Act.UI.LayoutDesigner.LayoutType.Window).layoutName;
 
             // Important: restore draw order by ZIndex
-            foreach (var info in layout.Buttons.OrderBy(b => b.ZIndex))
+            foreach (var info in layout.Buttons.OrderByDescending(b => b.ZIndex))
             {
                 ButtonAI btn = ButtonHelpers.CreateButtonFromType(info.EventType);
                 if (btn == null)
@@ -953,14 +958,17 @@ public class DesignOverlay : Panel
 
     private DesignerZone GetZone(Point pt)
     {
-        // This split uses a fixed 60px top band, divided at the horizontal midpoint. Left of the
-        // midpoint is Toolbar and right of it is Timed, independent of where the timed strip is
-        // drawn. GetDropZoneType uses the panel geometry instead.
-        int mid = this.Width / 2;
+        // This split follows the panel geometry: the toolbar strip at the top and the timed strip
+        // at the bottom.
+        int timedTop = this.Height - pnlTimedZone.Height;
 
-        // top band (60px tall)
-        if (pt.Y <= 60)
-            return pt.X < mid ? DesignerZone.Toolbar : DesignerZone.Timed;
+        // toolbar strip
+        if (pt.Y <= pnlToolbarZone.Height)
+            return DesignerZone.Toolbar;
+
+        // timed strip
+        if (pt.Y >= timedTop)
+            return DesignerZone.Timed;
 
         // everything below is main
         return DesignerZone.Main;
@@ -975,6 +983,9 @@ public class DesignOverlay : Panel
             btn.Left + btn.Width / 2,
             btn.Top + btn.Height / 2
         );
+        // A strip button's place is relative to its strip; GetZone reads overlay coordinates.
+        if (btn.Parent != null && btn.Parent != this)
+            center = PointToClient(btn.Parent.PointToScreen(center));
 
         var zone = GetZone(center);
 
@@ -1273,8 +1284,9 @@ public class DesignOverlay : Panel
 
     private ButtonAI CreateButtonFromLayout(ButtonLayoutInfo info)
     {
-        // The button is always the base ButtonAI type, whatever EventType the layout info carries.
-        ButtonAI btn = new ButtonAI();
+        // The button type follows the EventType the layout info carries, falling back to the base
+        // ButtonAI type.
+        ButtonAI btn = ButtonHelpers.CreateButtonFromType(info.EventType) ?? new ButtonAI();
         ApplyLayoutInfoToButton(info, btn);
 
         btn.Size = new Size(info.Width, info.Height);

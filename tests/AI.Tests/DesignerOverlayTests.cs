@@ -85,5 +85,52 @@ namespace AI.Tests
                 plugin.OnUnLoad();
             }
         }
+
+        /// <summary>
+        /// Two overlapping buttons of the AI layout, saved with ZIndex 0 (frontmost, as the designer saves a child
+        /// index) and 1: the designer and, after its Close, the contact detail layout keep the ZIndex 0 button in front.
+        /// </summary>
+        [Fact]
+        public void DesignerAndLayoutKeepTheSavedStackingOrder()
+        {
+            string data = Path.Combine(Path.GetTempPath(), "act-" + Guid.NewGuid().ToString("N"), "sample.xml");
+            Directory.CreateDirectory(Path.GetDirectoryName(data));
+            File.WriteAllText(data, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"))
+                .Replace("</ActDatabase>", "<Preference><Key>/CONTACT/DEFAULTLAYOUT</Key><Value>Contact.cly</Value></Preference></ActDatabase>"));
+            string layouts = Path.Combine(Path.GetDirectoryName(data), "sample-database files", "Layouts");
+            Directory.CreateDirectory(layouts);
+            var saved = new ButtonLayout();
+            saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Front", EventType = Enumerators.AiDesignMode.Button, Left = 40, Top = 120, Width = 100, Height = 30, ZIndex = 0 });
+            saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Back", EventType = Enumerators.AiDesignMode.Button, Left = 60, Top = 130, Width = 100, Height = 30, ZIndex = 1 });
+            using (var file = File.Create(Path.Combine(layouts, "Contact.cly.ai"))) new XmlSerializer(typeof(ButtonLayout)).Serialize(file, saved);
+
+            AIAU plugin = Assert.Single(ActHost.PluginLoader.CreatePlugins(typeof(AIAU).Assembly).OfType<AIAU>());
+            var hand = new Timer { Interval = 150 };
+            hand.Tick += (s, e) =>
+            {
+                foreach (Form form in Application.OpenForms.Cast<Form>().ToList())
+                    if (form.Visible && (form is Gallanex.AI.registration.frmNagRegistrationAI || form is Gallanex.AI.UI.forms.frmAiError)) form.Close();
+            };
+            hand.Start();
+            using (var app = new ActApplication())
+            {
+                plugin.OnLoad(app);
+                app.Show();
+                app.Logon(data, "Alex Reed", "");
+                hand.Stop();
+
+                Control detail = app.Controls.Find("PanelDetail", true).Single();
+                ((Button)app.Controls.Find("btnDesigner", true).Single()).PerformClick();
+                Application.DoEvents();
+                var overlay = detail.Controls.OfType<DesignOverlay>().Single();
+                Func<Control, string, int> index = (parent, name) => parent.Controls.GetChildIndex(parent.Controls.OfType<ButtonAI>().Single(b => b.ButtonName == name));
+                Assert.True(index(overlay, "Front") < index(overlay, "Back"));
+
+                ((Button)overlay.Toolbar.Controls.Find("btnClose", true).Single()).PerformClick();
+                Application.DoEvents();
+                Assert.True(index(detail, "Front") < index(detail, "Back"));
+                plugin.OnUnLoad();
+            }
+        }
     }
 }
