@@ -539,7 +539,7 @@ namespace Gallanex.AI.UI
             {
                 // Add our top-level menu item
                 AIAU_icon = helpers.Images.GetEmbeddedIcon("Gallanex.AI.UI.images.Gallanex.UI.ImpactAI.ico");
-                AIAU_Image = helpers.Images.GetEmbeddedIcon("Gallanex.AI.UI.images.Gallanex.UI.ImpactAI.ico").ToBitmap();
+                AIAU_Image = AIAU_icon.ToBitmap();
 
                 string topLevelMenuLable = $"Impact Studio";
                 helpers.HelpersACTAPPFunctions.AddMenuTop(
@@ -890,8 +890,9 @@ namespace Gallanex.AI.UI
                         // code depends on the panel being visible whenever the preference was
                         // TRUE.
                         pnlContactDetails.Visible = !pnlContactDetails.Visible;
-                        usrAIPanelContactDetails.isRunning = false;
-                        btnOpenPanel.Visible = true;
+                        pnlContactDetailsSplitter.Visible = pnlContactDetails.Visible;
+                        if (usrAIPanelContactDetails != null) usrAIPanelContactDetails.isRunning = false;
+                        if (btnOpenPanel != null) btnOpenPanel.Visible = true;
                     }
                 }
             }
@@ -915,7 +916,7 @@ namespace Gallanex.AI.UI
                 {
                     pnlContactDetails.Visible = shouldShow;
                     pnlContactDetailsSplitter.Visible = shouldShow;
-                    btnOpenPanel.Visible = !shouldShow;
+                    if (btnOpenPanel != null) btnOpenPanel.Visible = !shouldShow;
                 }
 
                 if (!shouldShow) return;
@@ -992,7 +993,7 @@ namespace Gallanex.AI.UI
                     // Show the panel
                     pnlContactDetailsSplitter.Visible = true;
                     pnlContactDetails.Visible = true;
-                    btnOpenPanel.Visible = false;
+                    if (btnOpenPanel != null) btnOpenPanel.Visible = false;
                 }
 
                 Cursor.Current = Cursors.Default;
@@ -1039,6 +1040,10 @@ namespace Gallanex.AI.UI
 
                     // Control created in single place
                     pnlContactList.Height = 45;
+                    if (int.TryParse(Preferences.GetValue("CurrentView.Contact_ListView.SplitSize"), NumberStyles.Integer, CultureInfo.InvariantCulture, out int listSize))
+                    {
+                        pnlContactList.Height = listSize;
+                    }
                     pnlContactList.Dock = DockStyle.Top;
                     pnlContactList.BackColor = Color.White;
 
