@@ -63,6 +63,8 @@ namespace Gallanex.AI.UI.helpers
             }
             else btn = null;
 
+            frmScript.Dispose();
+
 
             return btn;
         }
