@@ -122,8 +122,8 @@ namespace Gallanex.AI.UI.helpers
 
             if (panelDetails == null) return;
 
-            // Order by ZIndex so add order matches your desired Z ordering
-            foreach (var info in layout.Buttons.OrderBy(b => b.ZIndex))
+            // Highest ZIndex first: ZIndex is the saved child index, where 0 is frontmost
+            foreach (var info in layout.Buttons.OrderByDescending(b => b.ZIndex))
             {
                 if (info == null) continue;
 
@@ -145,7 +145,7 @@ namespace Gallanex.AI.UI.helpers
                 // by WinForms to the end.
                 panelDetails.Controls.SetChildIndex(btn, info.ZIndex);
                 // BringToFront puts each new button on top of the controls already on the panel.
-                // Adding in ascending ZIndex therefore leaves the highest ZIndex frontmost.
+                // Adding in descending ZIndex therefore leaves ZIndex 0 frontmost, as saved.
                 btn.BringToFront();
             }
         }
@@ -493,6 +493,13 @@ namespace Gallanex.AI.UI.helpers
                     null,
                     null);
 
+                if (Errors != null && Errors.HasErrors)
+                {
+                    Cursor.Current = Cursors.Default;
+                    MessageBox.Show(string.Join(Environment.NewLine,
+                        Errors.Cast<CompilerError>().Select(e => e.ErrorText)), "Impact AI Studio");
+                }
+
             }
             catch (Exception ex)
             {
@@ -579,7 +586,7 @@ namespace Gallanex.AI.UI.helpers
 
             // Writing the file changes its timestamp and length, so the next cached load reparses
             // it.
-            _commandMap[info.Id.ToString()] = info;
+            _commandMap["aiStudio-ui://" + info.Id.ToString()] = info;
         }
         /// <summary>
         /// Copy every runtime property back into our ButtonLayoutInfo.
