@@ -105,7 +105,7 @@ namespace Gallanex.AI.UI.helpers
                 string parentUrn;
                 if (urn.StartsWith("GALLANEX:", StringComparison.OrdinalIgnoreCase))
                 {
-                    parentUrn = GetParentControlURN(urn.Substring(7));
+                    parentUrn = GetParentControlURN(urn.Substring(9));
                 }
                 else
                 {
@@ -154,7 +154,7 @@ namespace Gallanex.AI.UI.helpers
                 string parentUrn;
                 if (urn.StartsWith("GALLANEX:", StringComparison.OrdinalIgnoreCase))
                 {
-                    parentUrn = GetParentControlURN(urn.Substring(7));
+                    parentUrn = GetParentControlURN(urn.Substring(9));
                 }
                 else
                 {
@@ -240,6 +240,7 @@ namespace Gallanex.AI.UI.helpers
                 if (menuCommandBar == null) return;
 
                 CommandBarButton cmdButton = new CommandBarButton(menuText, menuText, null, urn, null, null);
+                if (handler != null) actApplication.RegisterCommand(urn, handler, RegisterType.Global);
 
                 if (icon != null)
                 {
