@@ -326,12 +326,21 @@ PreferencesAI preferences, string reportRepxFileName)
                 }
 
                 // Avoid serializing the ADO.NET DataSet
+                object dataSource = _report.DataSource;
+                string dataMember = _report.DataMember;
                 _report.DataSource = null;
-                // These bindings are not put back after saving, so the open report stays unbound
-                // until it is reloaded.
+                // These bindings are put back after saving, so the open report stays bound.
                 _report.DataMember = null;
 
-                _report.SaveLayoutToXml(path);
+                try
+                {
+                    _report.SaveLayoutToXml(path);
+                }
+                finally
+                {
+                    _report.DataSource = dataSource;
+                    _report.DataMember = dataMember;
+                }
 
                 if (panel != null)
                     panel.ReportState =
@@ -709,14 +718,15 @@ PreferencesAI preferences, string reportRepxFileName)
 
             try
             {
-                Form frm =
+                using (Form frm =
                     new Gallanex.AI.UI.forms.frmReportPreview(
                         hostApplication,
                         hostFramework,
                         preferences,
-                        reportRepxFileName);
-
-                frm.ShowDialog();
+                        reportRepxFileName))
+                {
+                    frm.ShowDialog();
+                }
             }
             catch (Exception ex)
             {
@@ -736,14 +746,15 @@ PreferencesAI preferences, string reportRepxFileName)
 
             try
             {
-                Form frm =
+                using (Form frm =
                     new Gallanex.AI.UI.forms.frmReportPreview(
                         hostApplication,
                         hostFramework,
                         preferences,
-                        report);
-
-                frm.ShowDialog();
+                        report))
+                {
+                    frm.ShowDialog();
+                }
             }
             catch (Exception ex)
             {
