@@ -94,8 +94,10 @@ namespace Gallanex.AI.UI.forms
                     LoadPreferencesEvents();
                 }
             }
-            catch
-            { }
+            catch (Exception ex)
+            {
+                MessageBox.Show(ex.Message, "Impact AI Studio", MessageBoxButtons.OK, MessageBoxIcon.Error);
+            }
             return;
         }
 
