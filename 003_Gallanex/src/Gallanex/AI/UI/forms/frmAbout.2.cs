@@ -23,6 +23,8 @@ namespace Gallanex.AI.UI.forms
 {
     public partial class frmAbout : Form
     {
+        private bool suppressSendContactPrompt;
+
         /// <summary>
         /// Loads the Research tab from preferences; the shared-field lists are held in the tmp
         /// fields until SaveChanges so that cancelling the dialog discards field selections.
@@ -55,9 +57,17 @@ namespace Gallanex.AI.UI.forms
                 chkIsVisibleStudio.Checked = (Preferences.GetValue("CurrentView.Contact_DetailView.Visible") == "TRUE");
                 chkIsVisibleContactList.Checked = (Preferences.GetValue("CurrentView.Contact_ListView.Visible") == "TRUE");
 
-                // Setting Checked here raises SendContact_CheckedChanged, which shows the consent
-                // prompt when the stored value is "TRUE".
-                chkSendContact.Checked = (Preferences.GetValue(ACTTableName.CONTACT + ".SEND.CONTACT") == "TRUE");
+                // Setting Checked here raises SendContact_CheckedChanged, which skips the consent
+                // prompt while the stored value is restored.
+                suppressSendContactPrompt = true;
+                try
+                {
+                    chkSendContact.Checked = (Preferences.GetValue(ACTTableName.CONTACT + ".SEND.CONTACT") == "TRUE");
+                }
+                finally
+                {
+                    suppressSendContactPrompt = false;
+                }
                 chkshareAttachedCompany.Checked = (Preferences.GetValue(ACTTableName.COMPANY + ".SEND.ATTACHED.COMPANY") == "TRUE");
                 chkShareContactNotes.Checked = (Preferences.GetValue(ACTTableName.CONTACTNOTES + ".SEND.ATTACHED.NOTES") == "TRUE");
                 chkShareContactHistories.Checked = (Preferences.GetValue(ACTTableName.HISTORY + ".SEND.ATTACHED.HISTORIES") == "TRUE");
@@ -178,7 +188,7 @@ namespace Gallanex.AI.UI.forms
         {
             // Turning sharing on needs explicit consent; declining resets the box, which raises
             // this handler again with Checked false and runs the enable logic below.
-            if (chkSendContact.Checked)
+            if (chkSendContact.Checked && !suppressSendContactPrompt)
             {
                 var results = MessageBox.Show(
                     "Impact Studio can use information from the current ACT! contact record to provide more accurate AI responses.\n\n" +
@@ -207,7 +217,7 @@ namespace Gallanex.AI.UI.forms
         {
             // The picker starts from the pending selection, so repeated edits build on each other;
             // the result is kept only in memory until SaveChanges.
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsContact, ACTTableName.CONTACT);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsContact, ACTTableName.CONTACT))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsContact = f.SelectedFields;
@@ -216,7 +226,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsAttachedCompany_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsCompany, ACTTableName.COMPANY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsCompany, ACTTableName.COMPANY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsCompany = f.SelectedFields;
@@ -225,7 +235,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsContactNotes_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsNotes, ACTTableName.CONTACTNOTES);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsNotes, ACTTableName.CONTACTNOTES))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsNotes = f.SelectedFields;
@@ -234,7 +244,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsContactHistories_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsHistory, ACTTableName.HISTORY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsHistory, ACTTableName.HISTORY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsHistory = f.SelectedFields;
@@ -243,7 +253,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsContactActivities_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsActivity, ACTTableName.ACTIVITY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsActivity, ACTTableName.ACTIVITY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsActivity = f.SelectedFields;
@@ -252,7 +262,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsContactOpportunities_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsOpportunity, ACTTableName.OPPORTUNITY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsOpportunity, ACTTableName.OPPORTUNITY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsOpportunity = f.SelectedFields;
@@ -597,7 +607,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsAttachedNotes_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsNotes, ACTTableName.CONTACTNOTES);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsNotes, ACTTableName.CONTACTNOTES))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsNotes = f.SelectedFields;
@@ -606,7 +616,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsAttachedHistory_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsHistory, ACTTableName.HISTORY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsHistory, ACTTableName.HISTORY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsHistory = f.SelectedFields;
@@ -615,7 +625,7 @@ namespace Gallanex.AI.UI.forms
 
         private void btnSelectFieldsAttachedActivity_Click(object sender, EventArgs e)
         {
-            var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsActivity, ACTTableName.ACTIVITY);
+            using (var f = new frmResearchFields(HostApplication, HostFramework, tmpSelectedFieldsActivity, ACTTableName.ACTIVITY))
             if (f.ShowDialog() == DialogResult.OK)
             {
                 tmpSelectedFieldsActivity = f.SelectedFields;
