@@ -32,6 +32,8 @@ namespace Gallanex.AI.UI.forms
 		internal GallanexEnumorators.ProductMode ProductMode = GallanexEnumorators.ProductMode.NotSet;
 		internal string tmpSelectedFieldsContact, tmpSelectedFieldsCompany, tmpSelectedFieldsGroup, tmpSelectedFieldsOpportunity, tmpSelectedFieldsNotes, tmpSelectedFieldsHistory, tmpSelectedFieldsActivity;
 		PromptRepository repo;
+		private readonly Font tabFontRegular = new Font("Segoe UI", 8.25f, FontStyle.Regular);
+		private readonly Font tabFontBold = new Font("Segoe UI", 8.25f, FontStyle.Bold);
 		private System.ComponentModel.IContainer components = null;
 		private Panel pnlTop;
 		private DropDownButton btnCancel;
@@ -328,6 +330,8 @@ namespace Gallanex.AI.UI.forms
 					}
 				}
 
+				report.Dispose();
+
 				// Drop orphaned rows
 				List<DataRow> toDelete = new List<DataRow>();
 				foreach (DataRow row in dtNew.Rows)
@@ -495,31 +499,36 @@ namespace Gallanex.AI.UI.forms
 		}
         private void XtraTabControl1_SelectedPageChanged(object sender, EventArgs e)
         {
-            btnTabAbout.Font = new Font("Segoe UI", 8.25f, FontStyle.Regular);
-            btnTabResearch.Font = new Font("Segoe UI", 8.25f, FontStyle.Regular);
-            btnTabDesign.Font = new Font("Segoe UI", 8.25f, FontStyle.Regular);
-            btnTabPrompt.Font = new Font("Segoe UI", 8.25f, FontStyle.Regular);
-            btnTabSupport.Font = new Font("Segoe UI", 8.25f, FontStyle.Regular);
+            btnTabAbout.Font = tabFontRegular;
+            btnTabResearch.Font = tabFontRegular;
+            btnTabDesign.Font = tabFontRegular;
+            btnTabPrompt.Font = tabFontRegular;
+            btnTabSupport.Font = tabFontRegular;
+            btnTabReports.Font = tabFontRegular;
 
             if (XtraTabControl1.SelectedTabPage == TabAbout)
             {
-                btnTabAbout.Font = new Font("Segoe UI", 8.25f, FontStyle.Bold);
+                btnTabAbout.Font = tabFontBold;
             }
             else if (XtraTabControl1.SelectedTabPage == TabResearch)
             {
-                btnTabResearch.Font = new Font("Segoe UI", 8.25f, FontStyle.Bold);
+                btnTabResearch.Font = tabFontBold;
             }
             else if (XtraTabControl1.SelectedTabPage == TabDesign)
             {
-                btnTabDesign.Font = new Font("Segoe UI", 8.25f, FontStyle.Bold);
+                btnTabDesign.Font = tabFontBold;
             }
             else if (XtraTabControl1.SelectedTabPage == TabPrompt)
             {
-                btnTabPrompt.Font = new Font("Segoe UI", 8.25f, FontStyle.Bold);
+                btnTabPrompt.Font = tabFontBold;
             }
             else if (XtraTabControl1.SelectedTabPage == TabDictation)
             {
-                btnTabSupport.Font = new Font("Segoe UI", 8.25f, FontStyle.Bold);
+                btnTabSupport.Font = tabFontBold;
+            }
+            else if (XtraTabControl1.SelectedTabPage == TabReports)
+            {
+                btnTabReports.Font = tabFontBold;
             }
 
         }
