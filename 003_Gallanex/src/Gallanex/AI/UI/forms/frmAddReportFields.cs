@@ -83,7 +83,7 @@ namespace Gallanex.AI.UI.forms
             this.lblTitle.Appearance.Font = new System.Drawing.Font("Tahoma", 8.25F, System.Drawing.FontStyle.Bold);
             this.lblTitle.Appearance.Options.UseFont = true;
             this.lblTitle.AutoSizeMode = DevExpress.XtraEditors.LabelAutoSizeMode.Vertical;
-            this.lblTitle.Location = new System.Drawing.Point(18, 48);
+            this.lblTitle.Location = new System.Drawing.Point(18, 18);
             this.lblTitle.Name = "lblTitle";
             this.lblTitle.Size = new System.Drawing.Size(590, 24);
             this.lblTitle.TabIndex = 0;
@@ -697,6 +697,20 @@ namespace Gallanex.AI.UI.forms
             string[] parts = from.Split(
                 new[] { ' ', '\t', '\r', '\n' },
                 StringSplitOptions.RemoveEmptyEntries);
+
+            if (joinIndex >= 0)
+            {
+                // Join keywords such as INNER, LEFT or OUTER that precede JOIN are dropped.
+                string[] joinKeywords = { "INNER", "LEFT", "RIGHT", "FULL", "OUTER", "CROSS" };
+                int count = parts.Length;
+
+                while (count > 0 && joinKeywords.Contains(parts[count - 1], StringComparer.OrdinalIgnoreCase))
+                {
+                    count--;
+                }
+
+                parts = parts.Take(count).ToArray();
+            }
 
             if (parts.Length < 2)
             {
