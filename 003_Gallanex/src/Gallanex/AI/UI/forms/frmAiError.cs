@@ -70,7 +70,7 @@ namespace Gallanex.AI.UI.forms
         public frmAiError(Exception execpt, object diagnosticObject, string diagnosticSql = null, string diagnosticPrompt = null, string diagnosticTitle = "AiResult")
         {
             InitializeComponent();
-            pictureBox1.Image = ResourceLoader.GetBitmap("Ai_info");
+            pictureBox1.Image = ResourceLoader.GetBitmap("Ai_Error");
             ex = execpt;
 
             this.diagnosticObject = diagnosticObject;
