@@ -90,10 +90,10 @@ namespace Gallanex.AI.helpers
                 if (line.StartsWith("- "))
                 {
                     // \pard resets paragraph formatting, so the 360-twip (quarter inch) indent
-                    // starts here; later plain lines inherit it until another \pard.
+                    // starts here; the \pard after the bullet paragraph clears it for later lines.
                     rtf.Append(@"\pard\li360\bullet ");
                     rtf.Append(EscapeRtf(line.Substring(2)));
-                    rtf.Append(@"\par ");
+                    rtf.Append(@"\par\pard ");
                     continue;
                 }
 
@@ -161,6 +161,8 @@ namespace Gallanex.AI.helpers
                 return text;
 
             text = text
+                .Replace("â€“", "-")
+                .Replace("â€”", "-")
                 .Replace("â€™", "'")
                 .Replace("’", "'")
                 .Replace("‘", "'")
@@ -190,18 +192,28 @@ namespace Gallanex.AI.helpers
         }
 
         /// <summary>
-        /// Only backslash and braces are escaped; backslash must go first or the escapes added for
-        /// braces would be doubled.
+        /// Backslash and braces are escaped and non-ASCII characters become \u escapes; backslash
+        /// must go first or the escapes added for braces would be doubled.
         /// </summary>
         private static string EscapeRtf(string value)
         {
             if (string.IsNullOrEmpty(value))
                 return "";
 
-            return value
+            string escaped = value
                 .Replace("\\", "\\\\")
                 .Replace("{", "\\{")
                 .Replace("}", "\\}");
+
+            StringBuilder sb = new StringBuilder(escaped.Length);
+            foreach (char c in escaped)
+            {
+                if (c > 127)
+                    sb.Append(@"\u").Append(unchecked((short)c)).Append('?');
+                else
+                    sb.Append(c);
+            }
+            return sb.ToString();
         }
 
         /// <summary>
