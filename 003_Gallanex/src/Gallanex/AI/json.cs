@@ -59,9 +59,10 @@ namespace Gallanex.AI
         {
             // Parse the error payload safely
             JToken root = SafeParse(json);
-            string msg = root?["error"]?["message"]?.ToString();
-            string type = root?["error"]?["type"]?.ToString();
-            string code = root?["error"]?["code"]?.ToString();
+            JObject err = (root as JObject)?["error"] as JObject;
+            string msg = err?["message"]?.ToString();
+            string type = err?["type"]?.ToString();
+            string code = err?["code"]?.ToString();
 
             string pretty = Pretty(json);
 
@@ -76,7 +77,7 @@ namespace Gallanex.AI
               .Append("</style></head><body>")
               .Append("<div class='card'>")
               .Append("<h2>").Append(HtmlEncode(type ?? "Error"))
-              .Append(code != null ? " — " + HtmlEncode(code) : "")
+              .Append(!string.IsNullOrEmpty(code) ? " — " + HtmlEncode(code) : "")
               .Append("</h2>");
 
             if (!string.IsNullOrWhiteSpace(msg))
