@@ -25,6 +25,8 @@ using System.Windows.Forms;
             Point dropPoint,
             Control RichTextControl)
         {
+            DesignOverlay overlay = null;
+            DesignerKeyboardFilter filter = null;
             try
             {
                 // 1. Capture underlying ACT UI
@@ -32,7 +34,7 @@ using System.Windows.Forms;
                 actTopPanel.DrawToBitmap(snapshot, new Rectangle(0, 0, snapshot.Width, snapshot.Height));
 
                 // 2. Create overlay UI
-                var overlay = new DesignOverlay(
+                overlay = new DesignOverlay(
                          hostApplication,
                          hostFramework,
                             tableName,
@@ -46,7 +48,7 @@ using System.Windows.Forms;
 
 
                 // Keyboard shortcuts while the designer is open
-            var filter = new DesignerKeyboardFilter(overlay);
+            filter = new DesignerKeyboardFilter(overlay);
             // A message filter sees key presses before the focused child control, so shortcuts
             // work whichever designer control has focus.
             Application.AddMessageFilter(filter);
@@ -145,7 +147,7 @@ using System.Windows.Forms;
                 {
                     // Aligned with the RichTextControl's left edge
                     Point leftAligned = RichTextControl.PointToScreen(new Point(
-                        RichTextControl.Location.X,
+                        0,
                          60)); 
 
                     toolbar.Location = leftAligned;
@@ -165,6 +167,13 @@ using System.Windows.Forms;
             {
                 // Any failure during setup surfaces only as a message box; callers must handle the
                 // null result.
+                if (filter != null) Application.RemoveMessageFilter(filter);
+                if (overlay != null)
+                {
+                    actTopPanel.DragEnter -= overlay.Overlay_DragEnter;
+                    actTopPanel.DragOver -= overlay.Overlay_DragOver;
+                    actTopPanel.Controls.Remove(overlay);
+                }
                 MessageBox.Show(ex.Message, "Impact AI Studio");
                 return null;
             }
