@@ -112,7 +112,7 @@ public partial class usrTaskScheduleOptions : System.Windows.Forms.UserControl
 								// The fields sit at odd indices and are read only when the split
 								// yields more than nine pieces; otherwise the file name, pad file
 								// and credentials keep their current values.
-								string[] parameter = a.Arguments.Split(new string[] { "\"  \"" }, StringSplitOptions.None);
+								string[] parameter = a.Arguments.Split(new string[] { "\"" }, StringSplitOptions.None);
 								if (parameter.Length > 9)
 								{
 									// Name of automatin File AutoRun/AutoReminder/AutoNotification/AutoMultiChannelCampaign
@@ -244,10 +244,10 @@ public partial class usrTaskScheduleOptions : System.Windows.Forms.UserControl
 				// delete existing task
 				try
 				{
-					// The old task is always removed first, so saving with the schedule unchecked
-					// leaves no task behind.
+					// The old task is removed here only when the schedule is unchecked, so saving
+					// unchecked leaves no task behind; otherwise registering below replaces it.
 					Task task = ts.FindTask(TaskName, true);
-					if (task != null)
+					if (task != null && !isScheduled)
 					{
 						ts.RootFolder.DeleteTask(TaskName);
 					}
@@ -265,6 +265,8 @@ public partial class usrTaskScheduleOptions : System.Windows.Forms.UserControl
 					return;
 				}
 
+				object previousSchedule = drNotification?["Active_Schedule"];
+				object previousActive = drNotification?["Active"];
 				try
 				{
 					// Create a task, but not registered yet
@@ -283,8 +285,13 @@ public partial class usrTaskScheduleOptions : System.Windows.Forms.UserControl
 				catch (Exception ex)
 				{
 					// Errors from building or registering, including the no-day check in
-					// AddSelectedTrigger, are shown here and not rethrown; the previous task has
-					// already been deleted by then.
+					// AddSelectedTrigger, are shown here and not rethrown; the previous task is
+					// left in place and the row's schedule values are restored.
+					if (drNotification != null)
+					{
+						drNotification["Active_Schedule"] = previousSchedule;
+						drNotification["Active"] = previousActive;
+					}
 					MessageBox.Show("excreate: " + ex.Message, "Impact Studio",
                         MessageBoxButtons.OK, MessageBoxIcon.Error);
 				}
