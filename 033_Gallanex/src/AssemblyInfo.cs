@@ -26,7 +26,7 @@ internal sealed class AssemblyInfo
       System.Reflection.AssemblyCopyrightAttribute myAssemblyCopyrightAttribute =
         (System.Reflection.AssemblyCopyrightAttribute)System.Attribute.GetCustomAttribute(Assembly.GetExecutingAssembly(),
         typeof(System.Reflection.AssemblyCopyrightAttribute));
-      return myAssemblyCopyrightAttribute.ToString();
+      return myAssemblyCopyrightAttribute.Copyright;
     }
   }
   public System.String Company
@@ -46,7 +46,7 @@ internal sealed class AssemblyInfo
       System.Reflection.AssemblyFileVersionAttribute myFileVersionAttribute =
         (System.Reflection.AssemblyFileVersionAttribute)System.Attribute.GetCustomAttribute(Assembly.GetExecutingAssembly(),
         typeof(System.Reflection.AssemblyFileVersionAttribute));
-      return myFileVersionAttribute.ToString();
+      return myFileVersionAttribute.Version;
     }
   }
   public System.String Description
