@@ -133,7 +133,7 @@ namespace Gallanex.UI.Designer.Controls
                 }
                 else if ( m_Wrapper.SelectedObject != value )
                 {
-                    bool refreshDescriptors = (value.GetType() != m_Wrapper.SelectedObject.GetType() );
+                    bool refreshDescriptors = (value == null || m_Wrapper.SelectedObject == null || value.GetType() != m_Wrapper.SelectedObject.GetType() );
 
                     m_Wrapper.SelectedObject = value;
 
@@ -172,6 +172,9 @@ namespace Gallanex.UI.Designer.Controls
                 return;
 
             m_PropertyDescriptors.Clear();
+
+            if (m_Wrapper.SelectedObject == null)
+                return;
 
 
             // show BROWSABLE properties
@@ -231,7 +234,10 @@ namespace Gallanex.UI.Designer.Controls
                 {
                     try
                     {
-                        ShowProperty(descriptors[browsableProperty]);
+                        PropertyDescriptor descriptor = descriptors[browsableProperty];
+                        if (descriptor == null)
+                            throw new ArgumentException("Property not found", browsableProperty);
+                        ShowProperty(descriptor);
                     }
                     catch (Exception)
                     {
