@@ -824,7 +824,7 @@ namespace Gallanex.UI.Designer
             this.mnuCut.ImageKey = "Cut.bmp";
             this.mnuCut.Key = "mnuCut";
             this.mnuCut.Name = "mnuCut";
-            this.mnuCut.Shortcut = System.Windows.Forms.Shortcut.CtrlC;
+            this.mnuCut.Shortcut = System.Windows.Forms.Shortcut.CtrlX;
             this.mnuCut.Text = "Cut";
             this.mnuCut.ToolTipText = "Cut";
             // 
@@ -833,7 +833,7 @@ namespace Gallanex.UI.Designer
             this.mnuCopy.ImageKey = "Copy.bmp";
             this.mnuCopy.Key = "mnuCopy";
             this.mnuCopy.Name = "mnuCopy";
-            this.mnuCopy.Shortcut = System.Windows.Forms.Shortcut.CtrlX;
+            this.mnuCopy.Shortcut = System.Windows.Forms.Shortcut.CtrlC;
             this.mnuCopy.Text = "Copy";
             this.mnuCopy.ToolTipText = "Copy";
             // 
@@ -986,7 +986,7 @@ namespace Gallanex.UI.Designer
             // mnuVertSpaceMakeEqual
             // 
             this.mnuVertSpaceMakeEqual.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Image;
-            this.mnuVertSpaceMakeEqual.ImageKey = "ctl_MakeSameHeight.bmp";
+            this.mnuVertSpaceMakeEqual.ImageKey = "ctl_MakeVertSpaceEqual.bmp";
             this.mnuVertSpaceMakeEqual.Key = "mnuVertSpaceMakeEqual";
             this.mnuVertSpaceMakeEqual.Name = "mnuVertSpaceMakeEqual";
             this.mnuVertSpaceMakeEqual.Text = "Make Vertical Space Equal";
