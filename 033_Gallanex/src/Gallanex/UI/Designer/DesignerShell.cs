@@ -96,6 +96,7 @@ namespace Gallanex.UI.Designer
                         {
                             fullFileName = od.FileName;
                         }
+                        od.Dispose();
                         // Cancelling the dialog leaves the handler before any counter, toolbox or
                         // tab is touched.
                         if (fullFileName == null) return;
@@ -118,9 +119,9 @@ namespace Gallanex.UI.Designer
                         this.myToolboxCodeSnippets.DesignerHost = newHost.DesignerHost;
                         this.myToolboxContainerControls.DesignerHost = newHost.DesignerHost;
                        
-                        // The tab caption is the text between the last backslash and the last dot.
+                        // The tab caption is the file name without folder or extension.
                         // For example, "C:\Forms\Contact.dly" gives "Contact".
-                        TabPage tp = new TabPage(fullFileName.Substring(fullFileName.LastIndexOf("\\") + 1, fullFileName.LastIndexOf(".") - fullFileName.LastIndexOf("\\") - 1));
+                        TabPage tp = new TabPage(Path.GetFileNameWithoutExtension(fullFileName));
                         // The Tag records the loader type that the Save As and Run commands later
                         // read back. The extension checks are case-sensitive, and any other
                         // extension leaves the Tag unset.
@@ -638,6 +639,8 @@ namespace Gallanex.UI.Designer
 				cHostControl = (Host.HostControl)tp.Controls[0];
                 // The math functions dataset is saved once per open tab, not once per call.
                 this.DesignerPreferences.SaveMathFunctionsDataSet(sDSMathFunctionsNameandPath, oDSMathFunctions);
+                if (!(cHostControl.HostSurface.Loader is Loader.BasicHostLoader))
+                    continue;
 				// PromptDispose returning false counts the document as unsaved, which makes the
 				// caller cancel closing.
 				if (((Loader.BasicHostLoader)cHostControl.HostSurface.Loader).PromptDispose())
