@@ -57,5 +57,33 @@ namespace Designer.Tests
                 Directory.Delete(dir, true);
             }
         }
+
+        /// <summary>A decimal property stored as zero in the layout (as the loader writes it: "0") is set on the live form's control.</summary>
+        [Fact]
+        public void ADecimalPropertyStoredAsZeroAppliesToALiveForm()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "designer-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            string file = Path.Combine(dir, "Contact.dly");
+            try
+            {
+                File.WriteAllText(file,
+                    "<Object type=\"" + typeof(Form).AssemblyQualifiedName + "\" name=\"Form1\" children=\"Controls\">" +
+                    "<Object type=\"" + typeof(NumericUpDown).AssemblyQualifiedName + "\" name=\"nudQuantity\" children=\"Controls\">" +
+                    "<Property name=\"Maximum\">0</Property>" +
+                    "</Object></Object>");
+
+                using (Form form = new Form())
+                {
+                    new FormLayoutSync(form, file, true);
+                    NumericUpDown live = (NumericUpDown)form.Controls.Find("nudQuantity", true).Single();
+                    Assert.Equal(0m, live.Maximum);
+                }
+            }
+            finally
+            {
+                Directory.Delete(dir, true);
+            }
+        }
     }
 }

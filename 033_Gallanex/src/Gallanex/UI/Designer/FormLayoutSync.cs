@@ -75,7 +75,7 @@ namespace Gallanex.UI.Designer
                 foreach (object obj in xmlDocument.DocumentElement.ChildNodes)
                 {
                     node = (XmlNode)obj;
-                    if (sNodeName == null)
+                    if (sNodeName == null && node.Attributes["name"] != null)
                     {
                         sNodeName = node.Attributes["name"].Value;
                     }
@@ -121,7 +121,7 @@ namespace Gallanex.UI.Designer
                 foreach (object obj in xmlDocument.DocumentElement.ChildNodes)
                 {
                     node = (XmlNode)obj;
-                    if (sNodeName == null)
+                    if (sNodeName == null && node.Attributes["name"] != null)
                     {
                         sNodeName = node.Attributes["name"].Value;
                     }
@@ -418,7 +418,7 @@ namespace Gallanex.UI.Designer
                         try
                         { SyncProperty(childNode, instance); }
                         catch (Exception ex)
-                        { instance = null; LogError(ex, "FormSyncLayout:SyncProperty"); }
+                        { LogError(ex, "FormSyncLayout:SyncProperty"); }
                     }
                     else if (childNode.Name.Equals("Event"))
                     {
@@ -535,7 +535,6 @@ namespace Gallanex.UI.Designer
                             }
                             else
                             {
-                                SyncProperty(childNode, val);
                                 vErr = "FormSyncLayout: " + string.Format("Only Property elements are allowed in content properties, not {0} elements.", childNode.Name);
                                 LogError(new Exception(string.Format("Only Property elements are allowed in content properties, not {0} elements.", childNode.Name)), vErr);
                             }
@@ -618,7 +617,10 @@ namespace Gallanex.UI.Designer
                     {
                         if (node.InnerText == "0.00" | node.InnerText == "0")
                         {
-                            value = node.InnerText;
+                            try
+                            { value = converter.ConvertFromInvariantString(node.InnerText); }
+                            catch (Exception)
+                            { value = node.InnerText; }
                         }
                         else
                         {
