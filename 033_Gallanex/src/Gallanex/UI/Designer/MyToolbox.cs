@@ -122,16 +122,19 @@ namespace Gallanex.UI.Designer
 								  e.Bounds.Width - imageBounds.Width,
 								  e.Bounds.Height);
 
-				StringFormat sf = new StringFormat();
+				using (StringFormat sf = new StringFormat())
+				using (Font font = new Font("Verdana", 12F, FontStyle.Regular, GraphicsUnit.World))
+				{
 				sf.LineAlignment = StringAlignment.Center;
 				sf.Alignment = StringAlignment.Near;
 
 				e.Graphics.DrawImage(tbItem.Bitmap, imageBounds);
 				e.Graphics.DrawString(tbItem.DisplayName, 
-									  new Font("Verdana", 12F, FontStyle.Regular, GraphicsUnit.World), 
+									  font, 
 									  Brushes.Black, 
 									  textBounds, 
 									  sf);
+				}
 
 			} 
 			catch (Exception ex) 
@@ -297,6 +300,7 @@ namespace Gallanex.UI.Designer
 						// never leaves the list.
 						if (this.SelectedIndex > 0) 
 						{
+							e.Handled = true;
 							this.SelectedIndex--;
 							theListBox.SelectedIndex = this.SelectedIndex;
 							theListBox.Invalidate(selectedRect);
@@ -307,6 +311,7 @@ namespace Gallanex.UI.Designer
 					case Keys.Down:     
 						if (this.SelectedIndex + 1 < theListBox.Items.Count) 
 						{
+							e.Handled = true;
 							this.SelectedIndex++;
 							theListBox.SelectedIndex = this.SelectedIndex;
 							theListBox.Invalidate(selectedRect);
@@ -488,13 +493,13 @@ namespace Gallanex.UI.Designer
 
 				ToolboxItem TextBoxLinkedGallanex = new ToolboxItem(typeof(TextBoxLinkedGallanex));
 				TextBoxLinkedGallanex.DisplayName = "Text Box - Hot Linked";
-				TextBoxLinkedGallanex.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Characte");
+				TextBoxLinkedGallanex.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Character");
 				TextBoxLinkedGallanex.Properties.Add("EntityName", entityname);
 				Items.Add(TextBoxLinkedGallanex); 
 
 				ToolboxItem TextBoxMultiLineGallanex = new ToolboxItem(typeof(TextBoxMultiLineGallanex));
 				TextBoxMultiLineGallanex.DisplayName = "Text Box - MultiLine";
-				TextBoxMultiLineGallanex.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Decimal");
+				TextBoxMultiLineGallanex.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Character");
 				TextBoxMultiLineGallanex.Properties.Add("EntityName", entityname);
 				Items.Add(TextBoxMultiLineGallanex); 
 				break;
@@ -715,7 +720,7 @@ namespace Gallanex.UI.Designer
 				Picture.Properties.Add("ACTFieldType", FieldDataType.Picture);
 				Items.Add(Picture); 
 				
-				ToolboxItem Uppercase = new ToolboxItem(typeof(TextBoxNumericGallanex));
+				ToolboxItem Uppercase = new ToolboxItem(typeof(TextBoxGallanex));
 				Uppercase.DisplayName = "Uppercase";
 				Uppercase.Properties.Add("ACTField", "NeedNewACTFieldinACT!");
 				Uppercase.Properties.Add("ACTFieldType", FieldDataType.Uppercase);
