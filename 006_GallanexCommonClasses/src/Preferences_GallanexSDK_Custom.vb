@@ -833,9 +833,10 @@ Public Class Preferences_GallanexSDK_Custom
             End If
             Return dsMathFunctions
         Catch ex As Exception
-            ' A file that cannot be read is overwritten with an empty formula table, so existing
-            ' formulas are lost.
-            Return CreateMathFunctionsDataset(SourceFile)
+            ' A file that cannot be read is logged and left on disk; an empty formula table is
+            ' returned.
+            LogError.Write(ex, "GetMathFunctionsDataSet")
+            Return CreateMathFunctionsDataset(Nothing)
         End Try
 
     End Function
@@ -876,8 +877,8 @@ Public Class Preferences_GallanexSDK_Custom
             DataSet.Tables.Add(dt)
 
             ' If this write fails, the empty in-memory DataSet is still returned and the file is
-            ' not created.
-            DataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
+            ' not created. Without a file name nothing is written.
+            If FileNameandPath IsNot Nothing Then DataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
 
             Return DataSet
 

@@ -1017,8 +1017,8 @@ Public Class Preferences_Impact
     ''' <summary>
     ''' Upgrades on read: columns added in later layouts are appended with default values so older
     ''' files load. Nothing is written back until the caller saves. A file with no tables returns
-    ''' Nothing. Any exception, including a table with rows but no Formula column, returns a new
-    ''' empty data set, and creating that set overwrites the file at fi.FullName.
+    ''' Nothing. Any exception, including a table with rows but no Formula column, is logged and
+    ''' returns a new empty data set; the file at fi.FullName is left as it is.
     ''' </summary>
     Public Function GetMathFunctionsDataSet(ByVal fi As System.IO.FileInfo) As DataSet
         Try
@@ -1094,7 +1094,10 @@ Public Class Preferences_Impact
             End If
             Return oDataSet
         Catch ex As Exception
-            Return CreateMathFunctionsDataset(fi.FullName)
+            ' A file that cannot be read is logged and left on disk; an empty formula table is
+            ' returned.
+            Utilities.LogError.Write(ex, "GetMathFunctionsDataSet")
+            Return CreateMathFunctionsDataset(Nothing)
         End Try
 
     End Function
@@ -1145,7 +1148,7 @@ Public Class Preferences_Impact
                 .Columns.Add("OrderID", System.Type.GetType("System.Int32"))
             End With
             oDataSet.Tables.Add(oDataTable)
-            oDataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
+            If FileNameandPath IsNot Nothing Then oDataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
             Return oDataSet
         Catch ex As Exception
             Return oDataSet

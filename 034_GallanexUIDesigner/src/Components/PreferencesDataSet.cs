@@ -31,8 +31,8 @@ namespace Gallanex.UI.Designer.Components
         string _AppConfigFilename = null;
         string _AppMathFunctionsFolder = null;
         /// <summary>
-        /// These fields start as Color.Empty and are not filled from the file here. Only the
-        /// property setters change them, and each setter also writes the value to disk.
+        /// These fields start as Color.Empty and are filled from the file by the constructor. The
+        /// property setters also change them, and each setter also writes the value to disk.
         /// </summary>
         Color _FormulaResultsNonActiveBackgroud = new Color();
         Color _FormulaFieldNonActiveBackgroud = new Color();
@@ -102,6 +102,12 @@ namespace Gallanex.UI.Designer.Components
 
         #region Private Members
         private System.Data.DataSet oDataSetConfig = new System.Data.DataSet();
+
+        private Color ReadColor(string PreferenceName, Color Current)
+        {
+            int argb;
+            return int.TryParse(GetValue(PreferenceName), out argb) ? Color.FromArgb(argb) : Current;
+        }
         #endregion
 
         #region Public Methods
@@ -149,6 +155,10 @@ namespace Gallanex.UI.Designer.Components
                     this.oDataSetConfig.ReadXml(AppConfigFilename);
                     this.oDataSetConfig.Tables[0].PrimaryKey = new DataColumn[] { oDataSetConfig.Tables[0].Columns["PreferenceName"] };
                 }
+                _FormulaResultsNonActiveBackgroud = ReadColor("FormulaResultsNonActiveBackgroud", _FormulaResultsNonActiveBackgroud);
+                _FormulaFieldNonActiveBackgroud = ReadColor("FormulaFieldNonActiveBackgroud", _FormulaFieldNonActiveBackgroud);
+                _FormulaResultsActiveBackgroud = ReadColor("FormulaResultsActiveBackgroud", _FormulaResultsActiveBackgroud);
+                _FormulaFieldActiveBackgroud = ReadColor("FormulaFieldActiveBackgroud", _FormulaFieldActiveBackgroud);
             }
             catch (Exception ex) { LogError.Write(ex, ex.Message); }
         }
@@ -287,8 +297,8 @@ namespace Gallanex.UI.Designer.Components
         #region GetandSetWindowFormOption
 
         /// <summary>
-        /// A file that is missing or unreadable is replaced by a new empty formula file. Its
-        /// existing contents are then overwritten on disk.
+        /// A file that is missing is replaced by a new empty formula file. A file that is
+        /// unreadable is logged and left on disk, and an empty in-memory table is returned.
         /// </summary>
         public DataSet GetMathFunctionsDataSet(string SourceFile)
         {
@@ -329,15 +339,15 @@ namespace Gallanex.UI.Designer.Components
                 }
                 return CustomDataSet;
             }
-            catch { return CreateMathFunctionsDataset(SourceFile); }
+            catch (Exception ex) { LogError.Write(ex, ex.Message); return CreateMathFunctionsDataset(null); }
         }
         /// <summary>
-        /// Write errors are swallowed, so a failed save is silent.
+        /// Write errors are logged and not rethrown.
         /// </summary>
         public void SaveMathFunctionsDataSet(string SourceFile, DataSet dataset)
         {
             try { dataset.WriteXml(SourceFile, XmlWriteMode.WriteSchema); }
-            catch (Exception) { }
+            catch (Exception ex) { LogError.Write(ex, ex.Message); }
         }
         /// <summary>
         /// Creates the empty MathFunctions table and writes it with its schema. If the write fails,
@@ -363,7 +373,7 @@ namespace Gallanex.UI.Designer.Components
 
                 CustomDataSet.Tables.Add(CustomDataTable);
 
-                CustomDataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema);
+                if (FileNameandPath != null) { CustomDataSet.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema); }
                 return CustomDataSet;
             }
             catch { return CustomDataSet; }
