@@ -169,6 +169,7 @@ namespace Gallanex.UI.Designer
 
                         if (fileOpen.ShowDialog() == DialogResult.OK)
                             fileName = fileOpen.FileName;
+                        fileOpen.Dispose();
 
                         // A cancelled dialog leaves fileName null, so nothing is created and the
                         // form counter is left unchanged.
@@ -193,14 +194,9 @@ namespace Gallanex.UI.Designer
                         myToolboxCodeSnippets.DesignerHost = newForm.DesignerHost;
                         myToolboxContainerControls.DesignerHost = newForm.DesignerHost;
                         myToolboxCascadeControls.DesignerHost = newForm.DesignerHost;
-                        // The tab title is the file name without folder or extension. For
-                        // "C:\Forms\Contact.dly", the last backslash is at 8 and the last dot at
-                        // 16, so Substring(9, 7) gives "Contact". A name with no dot, or a dot
-                        // only in a folder name, gives a negative or wrong length and ends in the
-                        // catch below.
-                        TabPage newTab = new TabPage(
-                            fileName.Substring(fileName.LastIndexOf("\\") + 1,
-                            fileName.LastIndexOf(".") - fileName.LastIndexOf("\\") - 1));
+                        // The tab title is the file name without folder or extension, so
+                        // "C:\Forms\Contact.dly" gives "Contact".
+                        TabPage newTab = new TabPage(Path.GetFileNameWithoutExtension(fileName));
 
                         // The tab's Tag records the loader type for the file. ".xml" and ".dly"
                         // both map to the basic loader, and ".cs" or ".vb" map to the CodeDom
@@ -278,14 +274,16 @@ namespace Gallanex.UI.Designer
                 case "mnuFileRun":
                     // Anything other than NoLoader or BasicDesignerLoader is treated as CodeDom.
                     // NoLoader documents are therefore run through the basic loader's Run, which
-                    // depends on their loader actually being a BasicHostLoader.
+                    // is called only when their loader is a BasicHostLoader.
                     bool isCodeDomLoader =
                         CurrentActiveDocumentLoaderType == LoaderType.NoLoader ? false :
                         (CurrentActiveDocumentLoaderType == LoaderType.BasicDesignerLoader ? false : true);
                     if (isCodeDomLoader == false)
                     {
                         HostControl hostControl = this.CurrentDocumentsHostControl;
-                        ((BasicHostLoader)hostControl.HostSurface.Loader).Run();
+                        BasicHostLoader basicLoader = hostControl.HostSurface.Loader as BasicHostLoader;
+                        if (basicLoader != null)
+                            basicLoader.Run();
                     }
                     else
                     {
@@ -332,6 +330,8 @@ namespace Gallanex.UI.Designer
                     // The full path is kept on the loader for the delete. Only the short name is
                     // used in the prompt and the output.
                     String fileToDelete = ((BasicHostLoader)hostControl2.HostSurface.Loader).fileName;
+                    if (fileToDelete == null)
+                        break;
                     fileToDelete = fileToDelete.Substring(fileToDelete.LastIndexOf(@"\") + 1);
                     switch (System.Windows.Forms.MessageBox.Show("Undo all Toolkit changes to " + fileToDelete + "?", "Gallanex Toolkit",
                                 System.Windows.Forms.MessageBoxButtons.YesNo,
@@ -569,11 +569,12 @@ namespace Gallanex.UI.Designer
                     HostControl hostControl3 = this.CurrentDocumentsHostControl;
                     object[] selectionArr = hostControl3.HostSurface.GetSelectedControls();
                     int nativeCount = 0;
-                    // Each element is cast to Control, so a selected non-control component throws
-                    // here. The native count is computed but not used by the shown code.
-                    foreach (Control item in selectionArr)
+                    // Only elements that are controls are checked; other selected components are
+                    // skipped. The native count is computed but not used by the shown code.
+                    foreach (object selected in selectionArr)
                     {
-                        if (item.Tag != null)
+                        Control item = selected as Control;
+                        if (item != null && item.Tag != null)
                         {
                             if (item.Tag.ToString().Contains("Originated=NATIVE")) nativeCount++;
                             if (item.Tag.ToString().Contains("isRemovable=FALSE")) nativeCount++;
@@ -583,14 +584,14 @@ namespace Gallanex.UI.Designer
                     // item is selected. Otherwise it opens with TextBox as the default type.
                     if (selectionArr.Length == 1)
                     {
-                        Form frmProperties = new frmOptions(selectionArr[0].GetType(), DesignerPreferences);
-                        frmProperties.ShowDialog();
+                        using (Form frmProperties = new frmOptions(selectionArr[0].GetType(), DesignerPreferences))
+                            frmProperties.ShowDialog();
                     }
 
                     else
                     {
-                        Form frmProperties = new frmOptions(typeof(System.Windows.Forms.TextBox), DesignerPreferences);
-                        frmProperties.ShowDialog();
+                        using (Form frmProperties = new frmOptions(typeof(System.Windows.Forms.TextBox), DesignerPreferences))
+                            frmProperties.ShowDialog();
                     }
                     //allow to refresh the view
                     DesignerPreferences = new Gallanex.UI.Designer.Components.PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\\\Gallanex Impact V5\\\\Gallanex.UI.Designer\\");
