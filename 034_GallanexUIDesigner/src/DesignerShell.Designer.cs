@@ -675,7 +675,7 @@ namespace Gallanex.UI.Designer
             this.mnuCut.ImageKey = "Cut.bmp";
             this.mnuCut.Key = "mnuCut";
             this.mnuCut.Name = "mnuCut";
-            this.mnuCut.Shortcut = System.Windows.Forms.Shortcut.CtrlC;
+            this.mnuCut.Shortcut = System.Windows.Forms.Shortcut.CtrlX;
             this.mnuCut.Text = "Cut";
             this.mnuCut.ToolTipText = "Cut";
             // 
@@ -684,7 +684,7 @@ namespace Gallanex.UI.Designer
             this.mnuCopy.ImageKey = "Copy.bmp";
             this.mnuCopy.Key = "mnuCopy";
             this.mnuCopy.Name = "mnuCopy";
-            this.mnuCopy.Shortcut = System.Windows.Forms.Shortcut.CtrlX;
+            this.mnuCopy.Shortcut = System.Windows.Forms.Shortcut.CtrlC;
             this.mnuCopy.Text = "Copy";
             this.mnuCopy.ToolTipText = "Copy";
             // 
@@ -774,7 +774,7 @@ namespace Gallanex.UI.Designer
             // mnuSizeToControlWidth
             // 
             this.mnuSizeToControlWidth.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Image;
-            this.mnuSizeToControlWidth.ImageKey = "ctl_MakeSameSize.png";
+            this.mnuSizeToControlWidth.ImageKey = "ctl_MakeSameWidth.png";
             this.mnuSizeToControlWidth.Key = "mnuSizeToControlWidth";
             this.mnuSizeToControlWidth.Name = "mnuSizeToControlWidth";
             this.mnuSizeToControlWidth.Text = "Make Same Width";
