@@ -568,9 +568,10 @@ namespace Gallanex.UI.Designer
 
             }
 			catch(Exception oerr){
-                // Any exception in construction is logged and swallowed, so callers can receive a
+                // Any exception in construction is logged and rethrown, so callers never receive a
                 // partly initialised shell.
                 LogError(oerr, "DesignerShell:new");
+                throw;
 			}
 		}
 		
