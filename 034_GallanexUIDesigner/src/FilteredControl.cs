@@ -29,12 +29,12 @@ namespace Gallanex.UI.Designer
         string selectedProperties = oConfig.GetValue("SelectedProperties");
         //Build A new set of property descriptors containing only the selected properties 
         PropertyDescriptorCollection PropertiesToShowPdc = new PropertyDescriptorCollection(new PropertyDescriptor[] { });
-        // Matching is by substring after ';', so ";Text" also keeps TextAlign and TextLength, and
-        // any name that is a prefix of a listed name passes.
+        // Matching is by whole name after ';', so ";Text" keeps only Text.
+        string[] selectedNames = selectedProperties.Split(';');
         foreach (PropertyDescriptor pd in pdc)
         {            
             // Filter based on Properties to Show 
-            if (selectedProperties.Contains(";" + pd.Name))
+            if (Array.IndexOf(selectedNames, pd.Name, 1) >= 1)
                 PropertiesToShowPdc.Add(pd);
         }
         return PropertiesToShowPdc; 
