@@ -112,9 +112,11 @@ namespace Gallanex.UI.Designer
                 e.Graphics.DrawImage(item.Bitmap, imageRect);
                 // The font is sized in world units (12) against the fixed ItemHeight of 16, so the
                 // text fits the row whatever the DPI setting. A new Font is created on every paint
-                // and never disposed.
-                e.Graphics.DrawString(item.DisplayName, new Font("Verdana", 12, FontStyle.Regular, GraphicsUnit.World),
-                      Brushes.Black, textRect, stringFormat);
+                // and disposed after drawing.
+                using (Font font = new Font("Verdana", 12, FontStyle.Regular, GraphicsUnit.World))
+                    e.Graphics.DrawString(item.DisplayName, font,
+                          Brushes.Black, textRect, stringFormat);
+                stringFormat.Dispose();
             }
             catch (System.Exception ex)
             {
@@ -267,6 +269,7 @@ namespace Gallanex.UI.Designer
                     case System.Windows.Forms.Keys.Up:
                         if (this.SelectedIndex > 0)
                         {
+                            e.Handled = true;
                             this.SelectedIndex = this.SelectedIndex - 1;
                             list.SelectedIndex = this.SelectedIndex;
                             list.Invalidate(oldRectangle);
@@ -276,6 +279,7 @@ namespace Gallanex.UI.Designer
                     case System.Windows.Forms.Keys.Down:
                         if ((this.SelectedIndex + 1) < list.Items.Count)
                         {
+                            e.Handled = true;
                             this.SelectedIndex = this.SelectedIndex + 1;
                             list.SelectedIndex = this.SelectedIndex;
                             list.Invalidate(oldRectangle);
@@ -444,7 +448,7 @@ namespace Gallanex.UI.Designer
                     Items.Add(tb_20);
                     ToolboxItem tb_21 = new ToolboxItem(typeof(TextBoxMultiLineGallanex));
                     tb_21.DisplayName = "Text Box - MultiLine";
-                    tb_21.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Decimal");
+                    tb_21.Properties.Add("ACTField", "NeedtoOpenACT!FieldSelector=Character");
                     tb_21.Properties.Add("EntityName", entityname);
                     Items.Add(tb_21);
                     ToolboxItem tb_22 = new ToolboxItem(typeof(TextBoxLookupGallanex));
@@ -658,7 +662,7 @@ namespace Gallanex.UI.Designer
                     tbPic.Properties.Add("ACTFieldType", Act.Framework.Database.FieldDataType.Picture);
                     Items.Add(tbPic);
 
-                    ToolboxItem tbUCase = new ToolboxItem(typeof(TextBoxNumericGallanex));
+                    ToolboxItem tbUCase = new ToolboxItem(typeof(TextBoxGallanex));
                     tbUCase.DisplayName = "Uppercase";
                     tbUCase.Properties.Add("ACTField", "NeedNewACTFieldinACT!");
                     tbUCase.Properties.Add("ACTFieldType", Act.Framework.Database.FieldDataType.Uppercase);
@@ -767,7 +771,7 @@ namespace Gallanex.UI.Designer
 
                     ToolboxItem tbiCascaGroup = new ToolboxItem(typeof(PanelCascadeGallanex));
                     tbiCascaGroup.DisplayName = "Cascade from Groups";
-                    tbiCascaGroup.Properties.Add("LinkedTable", "Company!");
+                    tbiCascaGroup.Properties.Add("ACTField", "Group");
                     tbiCascaGroup.Properties.Add("EntityName", entityname);
                     Items.Add(tbiCascaGroup);
 
@@ -1381,8 +1385,8 @@ namespace Gallanex.UI.Designer
                             ToolboxItem tbiE = new ToolboxItem(tVal2);
                             tbiE.DisplayName = cFD.DisplayName;
                             // Product fields are always keyed by display name, even when an alias
-                            // exists. The duplicate check below still compares against the alias
-                            // when one is present.
+                            // exists. The duplicate check below compares against the display name
+                            // as well as the alias, which the quick properties store.
                             tbiE.Properties.Add("ACTField", cFD.DisplayName);
 
 
@@ -1402,7 +1406,9 @@ namespace Gallanex.UI.Designer
                                             if (System.ComponentModel.TypeDescriptor.GetProperties(io)["ACTField"].GetValue(io) != null)
                                             {
                                                 if (System.ComponentModel.TypeDescriptor.GetProperties(io)["ACTField"].GetValue(io).ToString().ToUpper() ==
-                                                ((MutableEntityFieldDescriptor)cFD).Alias.ToString().ToUpper())
+                                                ((MutableEntityFieldDescriptor)cFD).Alias.ToString().ToUpper() ||
+                                                System.ComponentModel.TypeDescriptor.GetProperties(io)["ACTField"].GetValue(io).ToString().ToUpper() ==
+                                                ((MutableEntityFieldDescriptor)cFD).DisplayName.ToString().ToUpper())
                                                 {
                                                     blnFound2 = true;
                                                     break;
@@ -1680,10 +1686,9 @@ namespace Gallanex.UI.Designer
                     tbiAC_08.DisplayName = "Activity - Contacts";
                     tbiAC_08.Properties.Add("ACTField", "ACTIVITY Contacts");
                     tbiAC_08.Properties.Add("ACTTable", "ACTIVITY Contacts");
-                    // This checks the plain table name, while the item itself stores "ACTIVITY
-                    // Contacts" as its ACTTable. The check therefore finds controls from the
-                    // single-line contacts entry, not earlier copies of this one. The three
-                    // entries that follow work the same way.
+                    // The control this entry makes sets its own ACTTable to "Contact", so one
+                    // already on the surface hides the entry. The three entries that follow work
+                    // the same way.
                     if (!ACTTableIsOnSurface("Contact"))
                         Items.Add(tbiAC_08);
 
