@@ -312,10 +312,10 @@ namespace Gallanex.UI.Designer
 
                     foreach (Control comp in comps)
                     {
-                        ((Control)(Janus.Windows.EditControls.UIFontPicker)comp).Font = new Font(((FontFamily)((Janus.Windows.EditControls.UIFontPicker)sender).SelectedValue).Name, ((Control)(Janus.Windows.EditControls.UIFontPicker)comp).Font.Size);
+                        comp.Font = new Font(((FontFamily)((Janus.Windows.EditControls.UIFontPicker)sender).SelectedValue).Name, comp.Font.Size);
 
                         PropertyDescriptor ppFONT = TypeDescriptor.GetProperties(comp)["Font"];
-                        if (ppFONT != null) ppFONT.SetValue(comp, new Font(((FontFamily)((Janus.Windows.EditControls.UIFontPicker)sender).SelectedValue).Name, ((Control)(Janus.Windows.EditControls.UIFontPicker)comp).Font.Size));
+                        if (ppFONT != null) ppFONT.SetValue(comp, new Font(((FontFamily)((Janus.Windows.EditControls.UIFontPicker)sender).SelectedValue).Name, comp.Font.Size));
 
                         if (!Loading)
                             IsDirty.Invoke(comp, new PropertyChangedEventArgs("Font"));
@@ -562,8 +562,7 @@ namespace Gallanex.UI.Designer
                                 // Loading stays true while the editors are filled from the
                                 // control, so the change handlers it triggers (colour, tooltip)
                                 // set the values back without raising IsDirty. It is reset to
-                                // false only at the end of this try block; an exception before
-                                // then leaves it true.
+                                // false at the end of this try block, or in its catch block.
                                 Loading = true;
                                 control = (Control)comps[0];
 
@@ -603,7 +602,7 @@ namespace Gallanex.UI.Designer
                                         {
                                             if (EntityName == String.Empty || ACTField == String.Empty)
                                             {
-                                                EditorSelectTableAndField csfae = new EditorSelectTableAndField(null, this.HostFramework, ACTTableName.eCustomTable, TypeOfTablePopUp, EntityDescriptor.Name);
+                                                EditorSelectTableAndField csfae = new EditorSelectTableAndField(null, this.HostFramework, ACTTableName.eCustomTable, TypeOfTablePopUp, EntityName);
                                                 if (csfae.ShowDialog() == DialogResult.OK)
                                                 {
                                                     EntityName = csfae.GetEntityName;
@@ -900,6 +899,7 @@ namespace Gallanex.UI.Designer
                             }
                             catch (Exception ex)
                             {
+                                Loading = false;
                                 LogError.Write(ex, "SetValues:case 1" + ex.Message);
                             }
                             break;
