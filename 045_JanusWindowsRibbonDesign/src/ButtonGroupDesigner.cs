@@ -30,7 +30,8 @@ namespace Janus.Windows.Ribbon.Design
             {
                 // The six creation verbs are appended after whatever CommandDesigner returns, so
                 // the select-parent verb stays first when present.
-                DesignerVerbCollection displayedVerbs = base.Verbs;
+                DesignerVerbCollection displayedVerbs = new DesignerVerbCollection();
+                displayedVerbs.AddRange(base.Verbs);
                 displayedVerbs.Add(new DesignerVerb("New Button", new System.EventHandler(OnNewButton)));
                 displayedVerbs.Add(new DesignerVerb("New CheckBox", new System.EventHandler(OnNewCheckBox)));
                 displayedVerbs.Add(new DesignerVerb("New ComboBox", new System.EventHandler(OnNewComboBox)));
@@ -114,8 +115,8 @@ namespace Janus.Windows.Ribbon.Design
                 // Reports a change through IComponentChangeService so the host sees a
                 // modification. When the service is unavailable, the command is still added, with
                 // no notification.
-                changeService.OnComponentChanging(this, TypeDescriptor.GetProperties(this)["Enabled"]);
-                changeService.OnComponentChanged(this, TypeDescriptor.GetProperties(this)["Enabled"], null, null);
+                changeService.OnComponentChanging(this.Component, TypeDescriptor.GetProperties(this.Component)["Commands"]);
+                changeService.OnComponentChanged(this.Component, TypeDescriptor.GetProperties(this.Component)["Commands"], null, null);
             }
         }
 	}

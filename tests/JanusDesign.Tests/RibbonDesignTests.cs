@@ -92,6 +92,15 @@ namespace JanusDesign.Tests
         }
 
         [Fact]
+        public void ButtonGroupDesigner_OffersTheSameSixVerbsOnEachRead()
+        {
+            ButtonGroupDesigner designer = new ButtonGroupDesigner();
+            designer.Initialize(new ButtonGroup());
+            Texts(designer.Verbs);
+            Assert.Equal(6, designer.Verbs.Count);
+        }
+
+        [Fact]
         public void BackstageMenuDesigner_AddsATabCaptionedWithItsSiteName()
         {
             IDesignerHost host = Host();
