@@ -175,11 +175,12 @@ namespace Janus.Windows.Ribbon.Design
         
         void OnNewTab(object sender, EventArgs e)
         {
-            RibbonTab tab = new RibbonTab();
+            RibbonTab tab = (RibbonTab)(designerHost.CreateComponent(typeof(RibbonTab)));
             // Name numbering follows the current count. Example: with 2 tabs the new one is "Tab
             // 3", even if that text already exists.
             tab.Text = "Tab " + (Ribbon.Tabs.Count + 1);
             Ribbon.Tabs.Add(tab);
+            SetDirty(Ribbon, "Tabs");
         }
         void OnCustomize(object sender, EventArgs e)
         {
