@@ -164,7 +164,7 @@ namespace Janus.Windows.Ribbon.Design
 
         /// <summary>
         /// Internal so other design classes can report a change through this designer; the changing
-        /// and changed pair uses its "Enabled" property.
+        /// and changed pair names the designed component's "Commands" property.
         /// </summary>
         internal void SetDirty()
 		{
@@ -172,8 +172,8 @@ namespace Janus.Windows.Ribbon.Design
 
             if (changeService != null)
 			{
-                changeService.OnComponentChanging(this, TypeDescriptor.GetProperties(this)["Enabled"]);
-                changeService.OnComponentChanged(this, TypeDescriptor.GetProperties(this)["Enabled"], null, null);
+                changeService.OnComponentChanging(this.Component, TypeDescriptor.GetProperties(this.Component)["Commands"]);
+                changeService.OnComponentChanged(this.Component, TypeDescriptor.GetProperties(this.Component)["Commands"], null, null);
 			}
 		}
     }
