@@ -21,13 +21,15 @@ namespace Janus.Windows.Ribbon.Design
             AssemblyLoaderHelper.AttachCurrentDomainEvents();
             this.tab = tab;
             this.designer = designer;
-            // The drag origin is the screen cursor position at the moment the glyph is created,
-            // not the position of the later mouse-down.
+            // The drag origin starts at the screen cursor position when the glyph is created,
+            // and is reset to the cursor position at each left mouse-down.
             dragPoint = Cursor.Position;
         }
 
         public override bool OnMouseDown(Glyph g, MouseButtons button, Point mouseLoc)
         {
+            if (button == MouseButtons.Left)
+                dragPoint = Cursor.Position;
             if(button == MouseButtons.Left && tab is BackstageMenu)
             {
                 designer.ShowBackstageMenu();
