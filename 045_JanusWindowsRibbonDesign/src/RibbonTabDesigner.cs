@@ -40,7 +40,7 @@ namespace Janus.Windows.Ribbon.Design
 
         private void OnNewGroup(object sender, EventArgs e)
 		{
-            // Raises change notifications first so the designer host marks the form as modified
+            // Raises the changing notification first so the designer host records the Groups edit
             // before the group is added.
             this.SetDirty();
             IDesignerHost host = (IDesignerHost)GetService(typeof(IDesignerHost));
@@ -50,6 +50,9 @@ namespace Janus.Windows.Ribbon.Design
             // 2".
             RibbonGroup.Text = "Group " + Tab.Groups.Count;
             Tab.Groups.Add(RibbonGroup);
+            IComponentChangeService changeService = (IComponentChangeService)GetService(typeof(IComponentChangeService));
+            if (changeService != null)
+                changeService.OnComponentChanged(Tab, TypeDescriptor.GetProperties(Tab)["Groups"], null, null);
 		}
 
 		private void SetDirty()
@@ -58,10 +61,9 @@ namespace Janus.Windows.Ribbon.Design
 
 			if (changeService != null)
 			{
-				// Changing and changed are raised as a pair on the designer's own "Text" property;
+				// Changing is raised on the tab's "Groups" property; changed follows the edit in OnNewGroup;
 				// if no change service exists, nothing is reported.
-				changeService.OnComponentChanging(this, TypeDescriptor.GetProperties(this)["Text"]);
-                changeService.OnComponentChanged(this, TypeDescriptor.GetProperties(this)["Text"], null, null);
+				changeService.OnComponentChanging(Tab, TypeDescriptor.GetProperties(Tab)["Groups"]);
 			}
 		}   
     }
