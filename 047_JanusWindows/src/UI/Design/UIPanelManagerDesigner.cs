@@ -276,10 +276,10 @@ namespace Janus.Windows.UI.Design
 		{
 			if (this.panelManager != null)
 			{
+				DesignerTransaction trans = null;
 				try 
 				{
 					IDesignerHost host = (IDesignerHost)GetService(typeof(IDesignerHost));
-					DesignerTransaction trans = null;
                     if (host != null)
                     {
                         trans = host.CreateTransaction("Add Panel");
@@ -310,6 +310,8 @@ namespace Janus.Windows.UI.Design
 				}
 				catch (Exception ex)
 				{
+					if (trans != null)
+						trans.Cancel();
 					MessageBox.Show(ex.ToString());
 				}
 			}
