@@ -542,7 +542,7 @@ namespace Gallanex.Common.GridEx
                                         LogError.Write(exception4, "Load FieldDesriptor into Tags:EntityManager");
                                     }
                                 }
-                                else if (column.DataMember.ToUpper().StartsWith(EntityName + " "))
+                                else if (column.DataMember.ToUpper().StartsWith(EntityName.ToUpper() + " "))
                                 {
                                     try
                                     {
@@ -621,11 +621,9 @@ namespace Gallanex.Common.GridEx
                                                     column.BoundMode = ColumnBoundMode.Bound;
                                                     column.BoundImageSize = new Size(100, 70);
                                                 }
-                                                // IndexOf(" ") returns -1 when the DataMember has no
-                                                // space. Substring then throws, and the catch below
-                                                // logs it after the formatting above has already
-                                                // been applied.
-                                                if (Operators.CompareString(column.DataMember.ToUpper(), (column.DataMember.Substring(0, column.DataMember.ToString().IndexOf(" "))).ToUpper() + " PRIVATE", false) == 0)
+                                                // A DataMember with no space is used whole as the
+                                                // entity name, as in the manager lookup above.
+                                                if (Operators.CompareString(column.DataMember.ToUpper(), (column.DataMember.Contains(" ") ? column.DataMember.Substring(0, column.DataMember.ToString().IndexOf(" ")) : column.DataMember).ToUpper() + " PRIVATE", false) == 0)
                                                 {
                                                     column.CheckBoxTrueValue = "Yes";
                                                     column.CheckBoxFalseValue = "No";
