@@ -116,13 +116,19 @@ namespace Gallanex.Common.GridEx
                 if (System.IO.File.Exists(LayoutName))
                     System.IO.File.Delete(LayoutName);
 
-                // If SaveLayoutFile throws, the stream is never closed here and the filter is not
+                // If SaveLayoutFile throws, the stream is still closed here and the filter is
                 // restored.
                 FileStream objFS = new FileStream(LayoutName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite);
-                mGridEx.SaveLayoutFile(objFS);
-                objFS.Close();
+                try
+                {
+                    mGridEx.SaveLayoutFile(objFS);
+                }
+                finally
+                {
+                    objFS.Close();
+                    mGridEx.RootTable.FilterCondition = mFilter;
+                }
                 objFS = null;
-                mGridEx.RootTable.FilterCondition = mFilter;
             }
             catch (System.UnauthorizedAccessException uaex)
             {
@@ -290,6 +296,7 @@ namespace Gallanex.Common.GridEx
                     column.WordWrap = true;
                     column.BoundImageSize = mfrmSelectColumnEdit.GetBoundImageSize;
                 }
+                mfrmSelectColumnEdit.Dispose();
             }
             catch (Exception ex)
             {
@@ -426,8 +433,8 @@ namespace Gallanex.Common.GridEx
                                 break;
                             }
                     }
-                    // On a freshly created root table, image columns take 100 by 70 here, but the
-                    // Image case of the type switch below sets 64 by 64 again before the method
+                    // On a freshly created root table, image columns take 100 by 70 here, and the
+                    // Image case of the type switch below keeps that size before the method
                     // returns.
                     if (isNewRootTable)
                     {
@@ -438,7 +445,7 @@ namespace Gallanex.Common.GridEx
                     // the alias, so key and DataMember can differ.
                     mGridEXColumn.Caption = Caption;
                     mGridEXColumn.DataMember = DataColName;
-                    if (AliasName == null)
+                    if (string.IsNullOrEmpty(AliasName))
                         mGridEXColumn.DataMember = DataColName;
                     else
                     {
@@ -630,7 +637,8 @@ namespace Gallanex.Common.GridEx
                         {
                             mGridEXColumn.ColumnType = Janus.Windows.GridEX.ColumnType.Image;
                             mGridEXColumn.AllowSort = false;
-                            mGridEXColumn.BoundImageSize = new System.Drawing.Size(64, 64);
+                            if (!isNewRootTable)
+                                mGridEXColumn.BoundImageSize = new System.Drawing.Size(64, 64);
                             break;
                         }
                 }

@@ -277,13 +277,15 @@ Partial Public Class GridExFunctions
       If File.Exists(LayoutName) Then File.Delete(LayoutName)
       ' The old file is deleted first, so a failed save can leave no layout file at all.
       Dim fsToLoadLayout As New FileStream(LayoutName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-      mGridEx.SaveLayoutFile(fsToLoadLayout)
-      fsToLoadLayout.Close()
+      Try
+        mGridEx.SaveLayoutFile(fsToLoadLayout)
+      Finally
+        fsToLoadLayout.Close()
+        ' The filter condition read before the save is assigned back to the root table afterwards,
+        ' also when the save fails, so the grid keeps the same filter it had before.
+        mGridEx.RootTable.FilterCondition = hGC
+      End Try
       fsToLoadLayout = Nothing
-
-      ' The filter condition read before the save is assigned back to the root table afterwards,
-      ' so the grid keeps the same filter it had before the layout was written.
-      mGridEx.RootTable.FilterCondition = hGC
     Catch ex As System.UnauthorizedAccessException
       LogError.MessageBox(ex, "GridExSaveLayouts")
     Catch ex As Exception
@@ -447,6 +449,7 @@ Partial Public Class GridExFunctions
         column.BoundImageSize = frmColumnEdit.GetBoundImageSize
 
       End If
+      frmColumnEdit.Dispose()
     Catch ex As Exception
       ' Errors from this method are logged as "EditColumnsDetails", not under the method name.
       LogError.Write(ex, "EditColumnsDetails")

@@ -135,7 +135,7 @@ If mColumn Is Nothing Then
 
 	'AliasName = name of sql column - original design required manual sql manipulation to match dynamic sorting
 	'now dynamic sorting uses key to detect sort
-	If AliasName Is Nothing Then
+	If String.IsNullOrEmpty(AliasName) Then
 		mColumn.DataMember = strKey
 	Else
 		'all items in selection use an alias

@@ -26,11 +26,13 @@ Partial Public Class GridExFunctions
 
             ms = New IO.FileStream(LayoutName, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
 
-            mGridEx.SaveLayoutFile(ms)
-            ms.Close()
+            Try
+                mGridEx.SaveLayoutFile(ms)
+            Finally
+                ms.Close()
+                mGridEx.RootTable.FilterCondition = fl
+            End Try
             ms = Nothing
-
-            mGridEx.RootTable.FilterCondition = fl
 
         Catch ex As UnauthorizedAccessException
             LogError.MessageBox(ex, "GridExSaveLayouts")
