@@ -161,9 +161,9 @@ namespace Gallanex.Common.GridEx
                                 MessageBoxIcon.Warning) == DialogResult.OK)
                             {
                                 // Passing an empty factory name stops this call from prompting
-                                // again if the file is still damaged, and the result is then saved
-                                // back over the same file.
-                                GridExLoadLayouts(LayoutFileName, string.Empty, mGridEx, HostFramework);
+                                // again if the factory layout is damaged too, and the result is
+                                // then saved over the damaged file.
+                                GridExLoadLayouts(LayoutNameFactory, string.Empty, mGridEx, HostFramework);
                                 GridExSaveLayouts(LayoutFileName, mGridEx);
                             }
                     }
@@ -190,10 +190,9 @@ namespace Gallanex.Common.GridEx
                         if (CommonPlugin.PluginMode == GallanexEnumorators.PluginMode.DmsMobile)
                         {
                             GridEXColumn colEditMobile = mGridEx.RootTable.Columns["EDIT_MOBILE"];
-                            // A new column made here is never added to RootTable.Columns, so its
-                            // settings only take effect when the loaded layout already has
-                            // "EDIT_MOBILE".
-                            if (colEditMobile == null) { colEditMobile = new GridEXColumn(); }
+                            // A new column made here is added to RootTable.Columns when the
+                            // loaded layout has no "EDIT_MOBILE" column.
+                            if (colEditMobile == null) { colEditMobile = new GridEXColumn(); mGridEx.RootTable.Columns.Add(colEditMobile); }
                             colEditMobile.Caption = "";
                             colEditMobile.DataMember = "";
                             colEditMobile.Key = "EDIT_MOBILE";
@@ -217,7 +216,7 @@ namespace Gallanex.Common.GridEx
                     }
                     catch (Exception ex)
                     {
-                        // Nothing
+                        LogError.Write(ex, "GridExLoadLayouts:EditMobile");
                     }
 
 

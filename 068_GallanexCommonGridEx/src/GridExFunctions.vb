@@ -112,13 +112,13 @@ Partial Public Class GridExFunctions
 
                 Catch ex As Xml.XmlException
                     ' An empty factory name suppresses the prompt. The rebuild call below
-                    ' passes an empty name, so a second parse failure of the same file is not
-                    ' prompted again.
+                    ' loads the factory layout with an empty name, so a parse failure of that
+                    ' file is not prompted again.
                     If LayoutNameFactory <> String.Empty Then
                         ' The short name is the text after the last backslash. With no
                         ' backslash, LastIndexOf gives -1, so the whole path is shown.
                         If MessageBox.Show("This layout file is damaged : " & LayoutFileName.Substring(LayoutFileName.LastIndexOf("\") + 1) & vbCr & LayoutFileName & vbCr & vbCr & "Click 'OK' to recreate this layout", "Grid Layout", MessageBoxButtons.OK, MessageBoxIcon.Warning) = DialogResult.OK Then
-                            GridExLoadLayouts(LayoutFileName, "", mGridEx, HostFramework)
+                            GridExLoadLayouts(LayoutNameFactory, "", mGridEx, HostFramework)
 
                             ' Writes the grid's current layout over the damaged file in User
                             ' mode.
