@@ -66,6 +66,7 @@ namespace Janus.Windows.ButtonBar.Design {
 			dlg.ShowDialog();
 			if(dlg.DialogResult == DialogResult.OK)
 				SetDirty();
+			dlg.Dispose();
 		}
 		
 		#endregion
@@ -144,6 +145,7 @@ namespace Janus.Windows.ButtonBar.Design {
 				RaiseComponentChanging(myPropDescr);
 				RaiseComponentChanged(myPropDescr, Color.Empty, ((ButtonBar)Control).BackColor);
 			}
+			dlg.Dispose();
 			
 		}
 		#endregion

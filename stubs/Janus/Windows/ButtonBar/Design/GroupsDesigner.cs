@@ -14,5 +14,10 @@ namespace Janus.Windows.ButtonBar.Design
         {
             DialogResult = PropertiesDialog.Show("ButtonBar Designer", ButtonBar);
         }
+
+        /// <summary>The designer disposes the dialog after use; the stand-in's form is already disposed when it closes.</summary>
+        public void Dispose()
+        {
+        }
     }
 }
