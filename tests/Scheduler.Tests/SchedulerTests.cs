@@ -47,6 +47,19 @@ namespace Scheduler.Tests
         }
 
         [Fact]
+        public void TheLogHoldsNeitherTheEncryptedPasswordNorTheUserName()
+        {
+            string password = Gallanex.AI.Pw.Encrypt("secret");
+            string user = Gallanex.AI.Pw.Encrypt("Alex Reed");
+
+            Assert.Equal(0, Run("AIStudio=True", SampleCopy(), password, user, Guid.NewGuid().ToString(), "Layout1"));
+
+            string log = File.ReadAllText(LogFile);
+            Assert.DoesNotContain(password, log);
+            Assert.DoesNotContain(user, log);
+        }
+
+        [Fact]
         public void WrongArgumentsEndWithTheirExitCodeAndRunNothing()
         {
             Assert.Equal(10, Run("AIStudio=True", SampleCopy(), "", "user", "not-a-guid", "Layout1"));

@@ -31,11 +31,11 @@ namespace Gallanex.UI.Scheduler
                 LogLine("--------------------------------------------------");
                 LogLine("Gallanex.UI.Scheduler.exe started");
                 LogLine("Argument count: " + args.Length);
-                // Every raw argument is logged before parsing, so the log also holds the encrypted
-                // password and user name as passed.
+                // Only the length of each raw argument is logged before parsing, so the log does
+                // not hold the encrypted password or user name.
                 for (int i = 0; i < args.Length; i++)
                 {
-                    LogLine($"args[{i}] = [{args[i]}]");
+                    LogLine($"args[{i}] length = {args[i].Length}");
                 }
 
 
@@ -45,7 +45,7 @@ namespace Gallanex.UI.Scheduler
                 LogLine("Parsed arguments successfully");
                 LogLine("AIStudio: " + schedulerArgs.AIStudio);
                 LogLine("PAD File: " + schedulerArgs.PadFile);
-                LogLine("User Name: " + schedulerArgs.UserName);
+                LogLine("User Name supplied: " + !String.IsNullOrEmpty(schedulerArgs.UserName));
                 LogLine("Action ID: " + schedulerArgs.ActionId);
                 LogLine("Layout: " + schedulerArgs.LayoutName);
                 
@@ -90,13 +90,17 @@ namespace Gallanex.UI.Scheduler
             //// Launch ACT with no UI
 
             HostFrameworkAutoRun.LogOn(args.PadFile, Pw.Decrypt(args.UserName), String.IsNullOrEmpty(args.EncryptedPassword) ? String.Empty : Pw.Decrypt(args.EncryptedPassword));
-            // A failed logon that returns without throwing still ends in ExitSuccess; only the
-            // "Logged Into" lines are skipped.
+            // A failed logon that returns without throwing is turned into an exception, so Main
+            // returns ExitUnhandledError.
             if (HostFrameworkAutoRun.IsLoggedOn == true)
             {
                 LogLine("Logged Into = " + args.PadFile);
 
                 LogLine("Run Completed = " + args.ActionId.ToString());
+            }
+            else
+            {
+                throw new InvalidOperationException("Logon did not succeed for " + args.PadFile);
             }
         }
 
