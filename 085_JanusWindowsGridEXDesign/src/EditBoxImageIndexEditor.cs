@@ -183,6 +183,7 @@ namespace Janus.Windows.GridEX.Design
                     if (value is Int32)
                     {
                         SetEditorProps(editBase, (int)value, editor);
+                        this.useImageKeys = false;
                     }
                     else
                     {
@@ -331,6 +332,7 @@ namespace Janus.Windows.GridEX.Design
                 imageR = new Rectangle(imageR.Right + 1, bounds.Top,
                     bounds.Width - imageR.Width - 2, bounds.Height);
                 TextRenderer.DrawText(g, name, f, imageR, foreColor, TextFormatFlags.SingleLine | TextFormatFlags.VerticalCenter);
+                f.Dispose();
             }
 
         }
