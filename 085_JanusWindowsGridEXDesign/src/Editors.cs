@@ -19,8 +19,7 @@ namespace Janus.Windows.GridEX.Design
     {
         IWindowsFormsEditorService edSvc = null;
         /// <summary>
-        /// This flag is set only on the group path and is never reset. Once set, it stays set for
-        /// later edits that use the same editor instance.
+        /// This flag is set only on the group path and is reset at the start of each edit.
         /// </summary>
         bool includeChildFields = false;
 
@@ -59,8 +58,8 @@ namespace Janus.Windows.GridEX.Design
         }
 
         /// <summary>
-        /// selIndex is never changed from -1, so the current column is never preselected. When
-        /// nulls are allowed, the last row is selected instead.
+        /// The current column is preselected. When it is not listed and nulls are allowed,
+        /// "(none)" is selected instead.
         /// </summary>
         void SetEditorProps(GridEXTable table, GridEXColumn columnValue, ListBox editor, bool allowNulls)
         {
@@ -76,17 +75,24 @@ namespace Janus.Windows.GridEX.Design
             if (table != null)
             {
                 this.AddColumnsToList(items, table, false, 0);
+                for (int i = 0; i < items.Count; i++)
+                {
+                    if (columnValue != null && ((GridEXValueListItem)items[i]).Value == (object)columnValue)
+                        selIndex = i;
+                }
                 // When the table is null the data source is never set. The list then stays empty,
-                // even of "(none)".
+                // even of "(none)". The list box has no parent yet: its own binding context fills
+                // it now, so that the current column can be selected before the drop-down opens.
+                editor.BindingContext = new BindingContext();
                 editor.DataSource = items;
             }
 
             if (selIndex == -1)
             {
-                if (allowNulls)
+                if (allowNulls && editor.Items.Count > 0)
                 {
-                    // This selects the last column, not "(none)", which is the first row.
-                    editor.SelectedIndex = editor.Items.Count - 1;
+                    // This selects "(none)", which is the first row.
+                    editor.SelectedIndex = 0;
                 }
             }
             else
@@ -104,6 +110,7 @@ namespace Janus.Windows.GridEX.Design
                 if (this.edSvc != null)
                 {
                     bool allowNulls = false;
+                    this.includeChildFields = false;
                     GridEXTable table = null;
                     if (context.Instance is GridEX)
                     {
@@ -122,9 +129,9 @@ namespace Janus.Windows.GridEX.Design
                     {
                         table = DesignHelper.GetDesignModeTable(context.Instance);
                         // Child-table columns are offered when the table allows child groups
-                        // explicitly, or when it is set to False while the grid itself allows
-                        // them.
-                        if (table.AllowChildTableGroups == InheritableBoolean.False &&
+                        // explicitly, or when it inherits the setting while the grid itself
+                        // allows them.
+                        if (table.AllowChildTableGroups == InheritableBoolean.Default &&
                             table.GridEX.AllowChildTableGroups == true)
                         {
                             this.includeChildFields = true;
@@ -158,15 +165,16 @@ namespace Janus.Windows.GridEX.Design
                     SetEditorProps(table, (GridEXColumn)value, editor, allowNulls);
                     this.edSvc.DropDownControl(editor);
                     // A header row or "(none)" also returns a null value, so either one clears the
-                    // property.
+                    // property where nulls are allowed.
                     if (editor.SelectedIndex == -1)
                     {
                         value = null;
                     }
-                    else
+                    else if (allowNulls || ((GridEXValueListItem)editor.SelectedItem).Value != null)
                     {
                         value = ((GridEXValueListItem)editor.SelectedItem).Value;
                     }
+                    editor.Dispose();
                 }
 
             }
@@ -306,6 +314,7 @@ namespace Janus.Windows.GridEX.Design
                     {
                         value = editor.SelectedItem;
                     }
+                    editor.Dispose();
                 }
             }
 

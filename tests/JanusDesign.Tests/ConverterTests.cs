@@ -74,6 +74,34 @@ namespace JanusDesign.Tests
             Assert.Equal("(none)", new ColumnConverter().ConvertTo(null, null, null, typeof(string)));
         }
 
+        // The property grid's context on a grid, and its drop-down service: the drop-down closes
+        // without a click on a row.
+        class GridContext : ITypeDescriptorContext, IServiceProvider, System.Windows.Forms.Design.IWindowsFormsEditorService
+        {
+            readonly object instance;
+            public GridContext(object instance) { this.instance = instance; }
+            public PropertyDescriptor PropertyDescriptor { get { return null; } }
+            public IContainer Container { get { return null; } }
+            public object Instance { get { return instance; } }
+            public void OnComponentChanged() { }
+            public bool OnComponentChanging() { return true; }
+            public object GetService(Type serviceType) { return this; }
+            public void CloseDropDown() { }
+            public void DropDownControl(System.Windows.Forms.Control control) { }
+            public System.Windows.Forms.DialogResult ShowDialog(System.Windows.Forms.Form dialog) { return System.Windows.Forms.DialogResult.None; }
+        }
+
+        [Fact]
+        public void ColumnEditor_KeepsTheCurrentColumnWhenTheDropDownClosesWithoutAClick()
+        {
+            var table = new GridEXTable();
+            table.AddColumn(new GridEXColumn { Key = "Name" });
+            table.AddColumn(new GridEXColumn { Key = "City" });
+            var grid = new GridEX { RootTable = table };
+            var context = new GridContext(grid);
+            Assert.Same(table.Columns[0], new ColumnEditor().EditValue(context, context, table.Columns[0]));
+        }
+
         [Fact]
         public void CommandTextComparer_SortsCommandsByText()
         {
