@@ -34,7 +34,8 @@ namespace Janus.Windows.GridEX.Design
 			// dialog opens.
 			if ( context != null && context.Instance != null && provider != null ) 
 			{
-				OpenFileDialog dlg = new OpenFileDialog();
+				using (OpenFileDialog dlg = new OpenFileDialog())
+				{
 				dlg.Filter = "All image Files(*.bmp;*gif;*.jpg;*jpeg;*.png;*.ico;*emf;*wmf)|*.bmp;*gif;*.jpg;*jpeg;*.png;*.ico;*emf;*wmf|Bitmap files (*.bmp;*gif;*.jpg;*jpeg;*.png;*.ico)|*.bmp;*gif;*.jpg;*jpeg;*.png;*.ico|Metafiles(*emf;*wmf)|*emf;*wmf";
 				DialogResult result = dlg.ShowDialog();
 				if ( result == DialogResult.OK ) 
@@ -45,7 +46,7 @@ namespace Janus.Windows.GridEX.Design
 					{
 						try 
 						{				
-							value =  System.Drawing.Bitmap.FromFile(dlg.FileName);									
+							value =  System.Drawing.Bitmap.FromStream(new MemoryStream(File.ReadAllBytes(dlg.FileName)));									
 						}
 						catch
 						{ 
@@ -54,6 +55,7 @@ namespace Janus.Windows.GridEX.Design
                             throw new ArgumentException();
 						}
 					}
+				}
 				}
 			}
 
