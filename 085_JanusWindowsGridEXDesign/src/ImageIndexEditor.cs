@@ -42,6 +42,8 @@ namespace Janus.Windows.GridEX.Design
 			if (defaultImage!=null)
 				editor.Items.Add( new GridEXValueListItem(-2,"(Default)"));
 			editor.Items.Add(new GridEXValueListItem(-1,"(none)"));
+			if (imageIndex==-1)
+				selectedIndex=editor.Items.Count-1;
 			if (imageList!=null)
 			{
 				for (int i=0;i<imageList.Images.Count;i++)
@@ -51,7 +53,7 @@ namespace Janus.Windows.GridEX.Design
 						selectedIndex=editor.Items.Count-1;
 				}
 			}
-			// A current index not found in the list, such as -1, or -2 when it is listed, selects
+			// A current index not found in the list, or -2 when it is listed, selects
 			// the first entry; for example with a default image and index -2, entry 0 is
 			// "(Default)".
 			if (selectedIndex==-1)
@@ -136,6 +138,7 @@ namespace Janus.Windows.GridEX.Design
 
 					// An int value means index editing; anything else is taken as a string key and
 					// switches drawing to keys.
+					useImageKeys=false;
 					if (value is int)
 						SetEditorProps(grid,(int)value,errorImg,listBox);
 					else 
@@ -147,6 +150,7 @@ namespace Janus.Windows.GridEX.Design
 					// new value.
 					edSvc.DropDownControl(listBox);	
 					value=((GridEXValueListItem)listBox.SelectedItem).Value;
+					listBox.Dispose();
 				}// if
 			}
 			return value;
@@ -283,6 +287,7 @@ namespace Janus.Windows.GridEX.Design
 				// Text starts one pixel right of the image box and fills the rest of the row.
 				rect=new Rectangle(rect.Right+1,bounds.Top,bounds.Width-rect.Width-2,bounds.Height);
 				TextRenderer.DrawText(g,text,font,rect,foreColor,TextFormatFlags.SingleLine|TextFormatFlags.VerticalCenter);
+				font.Dispose();
 			}
 		}
 
