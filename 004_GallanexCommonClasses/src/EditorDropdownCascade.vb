@@ -405,7 +405,7 @@ Public Class EditorDropdownCascade
                                 If MessageBox.Show("This field " & FormselectCustomField.GetFieldName & " has a picklist defined. This may cause inaccurate data entry since the drop down will be using two pick list values." & "The solution is to remove the picklist property from the field descriptor." & vbCr & vbCr & "Remove the picklist from the field property?", "Impact", MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question, Windows.Forms.MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                                     Exit Sub
                                 Else
-                                    Dim CustomEntityDescriptorObj As Act.Framework.CustomEntities.CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, Me.EntityManager.ManagedEntity.Name)
+                                    Dim CustomEntityDescriptorObj As Act.Framework.CustomEntities.CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityManager.ManagedEntity.Name)
 
                                     Dim FieldDescriptor As Act.Framework.Database.FieldDescriptor = CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityManager, CustomEntityFieldDescriptor)
                                     ' After the field is edited, the descriptor is looked up
