@@ -15,6 +15,7 @@ Public Class EditorGetPrintDocument
 
     Dim ButtonPrint As Gallanex.Common.Classes.CustomControls.ButtonPrintDocumentGallanex
     Dim Entityname As String = ""
+    Private TemplateDirectory As String = String.Empty
 
     ''' <summary>
     ''' Returns TPL for the Act! word processor and DOC for anything else, without the dot.
@@ -51,7 +52,7 @@ Public Class EditorGetPrintDocument
         cboBefore.SelectedIndex = ButtonPrint.BeforeAttach
         cboAfter.SelectedIndex = ButtonPrint.AfterAttach
 
-        ' Any failure here is swallowed. Preferences then stays Nothing, so PopulateListTemplates
+        ' Any failure here is logged. Preferences then stays Nothing, so PopulateListTemplates
         ' logs the error and leaves the list empty.
         Try
             Dim WorkgroupGallanexView As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & "\\Gallanex Impact V10\Gallanex.UI.Toolkit\"
@@ -64,6 +65,7 @@ Public Class EditorGetPrintDocument
                 EntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(EntityDescriptor)
             End If
         Catch ex As Exception
+            LogError.Write(ex, "EditorGetPrintDocument:New")
         End Try
 
         'Here we load all the Template documents
@@ -87,6 +89,7 @@ Public Class EditorGetPrintDocument
             Else
                 directory = Preferences(Entityname)
             End If
+            TemplateDirectory = directory
             Dim Directories As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(directory)
             ' Builds a pattern such as "*.DOC". The match is on extension only and does not
             ' include subfolders.
@@ -104,13 +107,13 @@ Public Class EditorGetPrintDocument
             Dim SelectedTemplate As String = ButtonPrint.TemplateNameAndPath
 
             ' The handler is reattached before the matching loop, so selecting the match writes
-            ' that item's value back to ButtonPrint.TemplateNameAndPath.
+            ' the folder plus that item's file name back to ButtonPrint.TemplateNameAndPath.
             AddHandler lstTemplates.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
 
             'And here we check if the current template matches any of the items
             For Each item As DevExpress.XtraEditors.Controls.ImageListBoxItem In lstTemplates.Items
                 ' Case-insensitive comparison against the file name held by each item.
-                If SelectedTemplate.ToUpper = item.Value.ToString.ToUpper Then
+                If System.IO.Path.GetFileName(SelectedTemplate).ToUpper = item.Value.ToString.ToUpper Then
                     lstTemplates.SelectedItem = item
                     Exit For
                 End If
@@ -125,7 +128,7 @@ Public Class EditorGetPrintDocument
         Try
             'Here it will be triggered when the selected is changed and set the current template
             If lstTemplates.SelectedItems.Count <> 0 Then
-                ButtonPrint.TemplateNameAndPath = CType(lstTemplates.SelectedItem.value, String)
+                ButtonPrint.TemplateNameAndPath = TemplateDirectory & CType(lstTemplates.SelectedItem.value, String)
             Else
                 ButtonPrint.TemplateNameAndPath = String.Empty
             End If
@@ -226,10 +229,11 @@ Public Class EditorGetPrintDocument
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
-            ' The saved path is always PreferenceFolderShared plus the file name. With nothing
-            ' selected, SelectedItem is Nothing, the exception is logged, and the later fields are
-            ' not saved.
-            ButtonPrint.TemplateNameAndPath = Me.PreferencesEntity.PreferenceFolderShared + CType(lstTemplates.SelectedItem, DevExpress.XtraEditors.Controls.ListBoxItem).Value
+            ' The saved path is the folder the list was filled from plus the file name. With nothing
+            ' selected, the template path is left as it is and the other fields are still saved.
+            If lstTemplates.SelectedItem IsNot Nothing Then
+                ButtonPrint.TemplateNameAndPath = TemplateDirectory & CStr(CType(lstTemplates.SelectedItem, DevExpress.XtraEditors.Controls.ListBoxItem).Value)
+            End If
             ButtonPrint.PreviewEmail = chkPreviewEmail.Checked
             ButtonPrint.BeforeAttach = cboBefore.SelectedIndex
             ButtonPrint.AfterAttach = cboAfter.SelectedIndex
