@@ -62,7 +62,8 @@ Public Class EditorSelectMathFunction
             Next
 
         Catch ex As Exception
-
+            Gallanex.Common.Utilities.LogError.Write(ex, "EditorSelectMathFunction:PopulateMathFunctions")
+            System.Windows.Forms.MessageBox.Show("Unable to load math functions: " & ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
         End Try
 
     End Sub
