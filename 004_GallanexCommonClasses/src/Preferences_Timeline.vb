@@ -286,13 +286,13 @@ Public Class Preferences_Timeline
 
         ' this next step will create a new row with a hidden field primary key value which is the next id value of the datatable
         wDatRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-        wDatRow("PreferenceName") = AttributeName
+        wDatRow("PreferenceName") = AttributeName.Trim
         wDatRow("PreferenceValue") = Value
         oDataSetConfig.Tables(0).Rows.Add(wDatRow)
         bWasSet = True
       Else
         ' alter existing attribute
-        If Not (wDatRow("PreferenceValue") = Value) Then
+        If wDatRow("PreferenceValue") Is DBNull.Value OrElse Not (wDatRow("PreferenceValue") = Value) Then
           wDatRow("PreferenceValue") = Value
           bWasSet = True
         End If
@@ -307,7 +307,7 @@ Public Class Preferences_Timeline
           iCounter = iCounter + 1
           If iCounter > 50 Then Exit While
         End While
-        oDataSetConfig.WriteXml(ConfigFilename)
+        oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
       End If
 
       ' Returns the value passed in, not a value read back from the file.
@@ -318,7 +318,7 @@ Public Class Preferences_Timeline
       ' either way, even though the in-memory row may already hold the new value.
       Threading.Thread.Sleep(3000)
       Try
-        oDataSetConfig.WriteXml(ConfigFilename)
+        oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
       Catch exx As Exception
         LogError.Write(exx, "PreferencesDataSet:SetValue")
         Return Nothing

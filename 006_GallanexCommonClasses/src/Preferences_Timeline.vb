@@ -292,12 +292,12 @@ Public Class Preferences_Timeline
          Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
          If oDataRow Is Nothing Then
             oDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-            oDataRow.Item("PreferenceName") = AttributeName
+            oDataRow.Item("PreferenceName") = AttributeName.Trim
             oDataRow.Item("PreferenceValue") = Value
             oDataSetConfig.Tables(0).Rows.Add(oDataRow)
             Modified = True
          Else
-            If Not oDataRow.Item("PreferenceValue") = Value Then
+            If oDataRow.Item("PreferenceValue") Is DBNull.Value OrElse Not oDataRow.Item("PreferenceValue") = Value Then
                oDataRow.Item("PreferenceValue") = Value
                Modified = True
             End If
@@ -312,7 +312,7 @@ Public Class Preferences_Timeline
                iDelayTime += 1
                If iDelayTime > 50 Then Exit Do
             Loop
-            oDataSetConfig.WriteXml(ConfigFilename)
+            oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
          End If
          Return Value
       Catch ex As Exception
@@ -320,7 +320,7 @@ Public Class Preferences_Timeline
          ' whether or not that attempt succeeds.
          Threading.Thread.Sleep(3000)
          Try
-            oDataSetConfig.WriteXml(ConfigFilename)
+            oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
          Catch ax As Exception
             LogError.Write(ax, "PreferencesDataSet:SetValue")
             Return Nothing
