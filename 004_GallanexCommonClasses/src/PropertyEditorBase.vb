@@ -33,7 +33,9 @@ Public MustInherit Class PropertyEditorBase : Inherits UITypeEditor
             Dim obj As System.Object = CType(context.Instance, Gallanex.UI.Designer.CustomPropertyManager).Obj
             EditControl = GetEditControl(obj, context.PropertyDescriptor.Name, context.PropertyDescriptor.GetValue(context.Instance))
 
-            If TypeOf EditControl Is Form Then
+            Dim IsForm As Boolean = TypeOf EditControl Is Form
+            If Not EditControl Is Nothing Then EditControl.Dispose()
+            If IsForm Then
                 Return UITypeEditorEditStyle.Modal
             End If
         Catch : End Try
@@ -72,8 +74,12 @@ Public MustInherit Class PropertyEditorBase : Inherits UITypeEditor
                             IEditorService.DropDownControl(m_EditControl)
                         End If
 
-                        If m_EscapePressed Then Return value                                            ' If ESCAPE was pressed, don't accept the new value
-                        Return GetEditedValue(m_EditControl, PropertyName, value)                       ' Return the value taken from the edit control.
+                        Try
+                            If m_EscapePressed Then Return value                                            ' If ESCAPE was pressed, don't accept the new value
+                            Return GetEditedValue(m_EditControl, PropertyName, value)                       ' Return the value taken from the edit control.
+                        Finally
+                            If TypeOf m_EditControl Is Form Then m_EditControl.Dispose()
+                        End Try
                     End If
                 End If
             End If
