@@ -25,9 +25,9 @@ Public Class UpgradePreferences
           Try
             ' A file is skipped when its renamed target already exists, so newer files are kept.
             ' Each rename failure is logged and the loop continues.
-            If Not IO.File.Exists(sFoundFile.Replace("v6", "V7")) Then
+            If Not IO.File.Exists(sFoundFile.Replace("v6", "V10")) Then
               ' RenameFile takes a bare file name, so the file stays in its own subfolder.
-              My.Computer.FileSystem.RenameFile(sFoundFile, Computer.JustFileName(sFoundFile).Replace("v6", "V7"))
+              My.Computer.FileSystem.RenameFile(sFoundFile, Computer.JustFileName(sFoundFile).Replace("v6", "V10"))
             End If
           Catch ex As Exception
             LogError.Write(ex, "UpgradePreferencesV6toV7:RenameFile")
