@@ -47,7 +47,7 @@ Public Class frmDuplicateChild
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' An invalid name leaves the dialog open so the user can correct it.
         If Not CustomSubEntity.isGoodCustomTableName(txtDisplayName.Text) Then Exit Sub
-        CreateNewTable(txtDisplayName.Text)
+        If Not CreateNewTable(txtDisplayName.Text) Then Exit Sub
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
