@@ -157,17 +157,6 @@ Public Class frmEntityDefineInterfaceOptions : Inherits Gallanex.Common.Classes.
 
     Private Sub uibtnSave_Click(sender As Object, e As EventArgs) Handles uibtnSave.Click
         Try
-            ' If an update call throws, every later assignment is skipped and the row keeps its
-            ' earlier values.
-            If Not EntityDescriptor.Description.ToString = txtDescription.Text.ToString Then
-                CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
-                drEntity("Description") = txtDescription.Text
-            End If
-            If Not EntityDescriptor.DisplayName.ToString = txtDisplayName.Text.ToString Then
-                CustomSubEntity.UpdateDisplayName(HostFramework, EntityDescriptor, txtDisplayName.Text)
-                drEntity("DisplayName") = txtDisplayName.Text
-            End If
-
             drEntity("Tab") = uichkTab.Checked
             drEntity("Menu") = uichkMenu.Checked
             drEntity("View") = uichkView.Checked
@@ -178,8 +167,21 @@ Public Class frmEntityDefineInterfaceOptions : Inherits Gallanex.Common.Classes.
             drEntity("CalendarEndDate") = cboEndDate.Text
             drEntity("CalendarDescription") = cboLabel.Text
 
-        Catch ex As Exception
+            ' If an update call throws, the later update is skipped and the row keeps its
+            ' earlier name and description.
+            If Not EntityDescriptor.Description = txtDescription.Text Then
+                CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
+                drEntity("Description") = txtDescription.Text
+            End If
+            If Not EntityDescriptor.DisplayName.ToString = txtDisplayName.Text.ToString Then
+                CustomSubEntity.UpdateDisplayName(HostFramework, EntityDescriptor, txtDisplayName.Text)
+                drEntity("DisplayName") = txtDisplayName.Text
+            End If
 
+        Catch ex As Exception
+            LogError.Write(ex, "uibtnSave_Click")
+            System.Windows.Forms.MessageBox.Show("The table settings could not be saved." & vbCr & vbCr & ex.Message, _
+                                            "Gallanex.UI.Impact.v10", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
         End Try
     End Sub
 

@@ -203,17 +203,6 @@ Public Class frmEntityDefineInterfaceOptions
             drEntity("icon") = Gallanex.Common.Utilities.Images.ConvertIconToBytes(NavBarButton.Groups("Group1").Items(0).Icon)
             drEntity("bitmap") = Gallanex.Common.Utilities.Images.ConvertImageToBytes(NavBarButton.Groups("Group1").Items(0).Image, Imaging.ImageFormat.Bmp)
 
-            ' The framework is called only when the text differs, and the row column is updated
-            ' with it.
-            If EntityDescriptor.Description.ToString <> txtDescription.Text.ToString Then
-                CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
-                drEntity("Description") = txtDescription.Text
-            End If
-            If EntityDescriptor.DisplayName.ToString <> txtDisplayName.Text.ToString Then
-                CustomSubEntity.UpdateDisplayName(HostFramework, EntityDescriptor, txtDisplayName.Text)
-                drEntity("DisplayName") = txtDisplayName.Text
-            End If
-
             ' These flags are stored every time, changed or not.
             drEntity("Tab") = uichkTab.Checked
             drEntity("Menu") = uichkMenu.Checked
@@ -227,8 +216,20 @@ Public Class frmEntityDefineInterfaceOptions
             drEntity("CalendarEndDate") = cboEndDate.Text
             drEntity("CalendarDescription") = cboLabel.Text
 
-        Catch ex As Exception
+            ' The framework is called only when the text differs, and the row column is updated
+            ' with it. If an update call throws, the later update is skipped.
+            If EntityDescriptor.Description <> txtDescription.Text Then
+                CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
+                drEntity("Description") = txtDescription.Text
+            End If
+            If EntityDescriptor.DisplayName.ToString <> txtDisplayName.Text.ToString Then
+                CustomSubEntity.UpdateDisplayName(HostFramework, EntityDescriptor, txtDisplayName.Text)
+                drEntity("DisplayName") = txtDisplayName.Text
+            End If
 
+        Catch ex As Exception
+            LogError.Write(ex, "uibtnSave_Click")
+            MessageBox.Show("The table settings could not be saved." & vbCr & vbCr & ex.Message, "Gallanex.UI.Impact", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
