@@ -20,8 +20,8 @@ Public NotInheritable Class frmRunAllMathFunctions
     ''' </summary>
     Dim gStrPreferenceFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V10\"
     ''' <summary>
-    ''' May come from the constructor. Otherwise it is filled on the first custom-table folder and
-    ''' kept for the life of the dialog.
+    ''' May come from the constructor. Otherwise it stays Nothing and each custom-table folder
+    ''' loads its own records.
     ''' </summary>
     Dim gEntitytList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex)
 
@@ -313,7 +313,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                 FieldBirthDate = Contacts.GetContactFieldDescriptorByANY("Birth Date", Me.gHostApplication.ActFramework)
                 ' Text that does not parse as a date throws here, before newContact.Update and
                 ' before any clearing. In that case c keeps its values.
-                FieldBirthDate.SetValue(newContact, Convert.ToDateTime(strBirthDate))
+                If Not String.IsNullOrEmpty(strBirthDate) Then
+                    FieldBirthDate.SetValue(newContact, Convert.ToDateTime(strBirthDate))
+                End If
 
                 newContact.SetCompanyLink(cCompany)
                 ' The new contact is saved before the numbered fields on c are cleared. A failure
@@ -369,6 +371,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                 CustomSubEntity.GetFieldDescriptorByANYString("Expirationdate", Me.PolicyEntityManager).SetValue(policy, Convert.ToDateTime(strExpd1))
                 CustomSubEntity.GetFieldDescriptorByANYString("Type", Me.PolicyEntityManager).SetValue(policy, strType)
                 policy.Update()
+                True_Create = True
             End If
         Catch ex As Exception
             Dim s As String = ""
@@ -639,10 +642,11 @@ Public NotInheritable Class frmRunAllMathFunctions
                                 Dim customdesc As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
                                 customdesc = CustomSubEntity.GetCustomEntityDescriptor(Me.gHostFramework, strEntity)
                                 Dim customemanager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Me.gHostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(customdesc)
-                                If Me.gEntitytList Is Nothing Then
-                                    Me.gEntitytList = CustomSubEntity.GetEntityList(Of CustomSubEntityGallanex)(customemanager, Nothing, Nothing)
+                                Dim customList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Me.gEntitytList
+                                If customList Is Nothing Then
+                                    customList = CustomSubEntity.GetEntityList(Of CustomSubEntityGallanex)(customemanager, Nothing, Nothing)
                                 End If
-                                intTotal = Me.gEntitytList.Count
+                                intTotal = customList.Count
                                 Dim list As Act.Framework.Contacts.ContactList = Nothing
                                 If BGArgs.Contact.ToUpper = "NONE" Then
                                     list = Nothing
@@ -683,7 +687,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                 End If
 
 
-                                For Each c As CustomSubEntityGallanex In Me.gEntitytList
+                                For Each c As CustomSubEntityGallanex In customList
                                     Try
                                         ' With Skip on, the four lookup lists below are not
                                         ' consulted. Every record whose Completed value is False
@@ -791,11 +795,15 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 For Each drRow As DataRow In ds_RULES.Tables(0).Select("", "OrderID")
                                                     If drRow("Active") = True Then
                                                         ' A failing formula does not stop the record's
-                                                        ' remaining formulas and is not logged.
+                                                        ' remaining formulas; it is logged.
                                                         Try
                                                             Math.CalculateMathRow(Me.gHostApplication, Me.gHostFramework, drRow, c, customemanager, Nothing, contact, comp, group, opp, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing, Me.Preferences)
                                                         Catch ex As Exception
                                                             Dim strError As String = ""
+                                                            Dim log = New System.IO.StreamWriter(Me.gStrPreferenceFolder & "MathLog.txt", True)
+                                                            log.WriteLine("Error - " & ex.Message & ": Math XML - " & System.IO.Path.GetFileName(xml) & ": " & strEntity & " - " & intCurrent)
+                                                            log.Close()
+                                                            log.Dispose()
                                                         End Try
                                                         ' Adds one per active formula on top of the one
                                                         ' added in Finally, so the percentage can pass 100
@@ -1235,15 +1243,14 @@ Public NotInheritable Class frmRunAllMathFunctions
                                 Dim customdesc As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
                                 customdesc = CustomSubEntity.GetCustomEntityDescriptor(Me.gHostFramework, strEntity)
                                 Dim customemanager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Me.gHostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(customdesc)
-                                ' gEntitytList is loaded from the current custom table only when
-                                ' the caller passed none. Once set, it is kept and reused for
-                                ' every later custom folder and every later run in this dialog.
-                                If Me.gEntitytList Is Nothing Then
-                                    Me.gEntitytList = CustomSubEntity.GetEntityList(Of CustomSubEntityGallanex)(customemanager, Nothing, Nothing)
+                                ' Records are loaded from the current custom table only when
+                                ' the caller passed no list. They are used for this folder only.
+                                Dim customList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Me.gEntitytList
+                                If customList Is Nothing Then
+                                    customList = CustomSubEntity.GetEntityList(Of CustomSubEntityGallanex)(customemanager, Nothing, Nothing)
                                 End If
-                                ' intTotal counts every record in gEntitytList, which may have
-                                ' been loaded for a different custom table.
-                                intTotal = Me.gEntitytList.Count
+                                ' intTotal counts every record in customList.
+                                intTotal = customList.Count
                                 ' These four lists are built once per custom folder from the
                                 ' drop-down text. They are used only to filter records in the
                                 ' unskipped path below. None, or any text not matched, leaves a
@@ -1288,10 +1295,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                                 End If
 
 
-                                ' Records come from gEntitytList, not from customemanager, so a
-                                ' preloaded list decides which records run for every custom
-                                ' folder.
-                                For Each c As CustomSubEntityGallanex In Me.gEntitytList
+                                ' Records come from customList, so a preloaded list decides
+                                ' which records run for every custom folder.
+                                For Each c As CustomSubEntityGallanex In customList
                                     Try
                                         ' With Skip on, only the Completed field decides whether a
                                         ' record runs. The contact, company, group and opportunity
@@ -1407,13 +1413,16 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                 data.Tables.Add(ds_RULES.Tables(0).Clone)
                                                 For Each drRow As DataRow In ds_RULES.Tables(0).Select("", "OrderID")
                                                     If drRow("Active") = True Then
-                                                        ' A failing formula is swallowed here, so the
+                                                        ' A failing formula is logged here, and the
                                                         ' remaining formulas for the same record still run.
-                                                        ' Nothing is logged for it.
                                                         Try
                                                             Math.CalculateMathRow(Me.gHostApplication, Me.gHostFramework, drRow, c, customemanager, Nothing, contact, comp, group, opp, Nothing, ACTData.ACTTableName.TBL_CUSTOM, Nothing, Me.Preferences)
                                                         Catch ex As Exception
                                                             Dim strError As String = ""
+                                                            Dim log = New System.IO.StreamWriter(Me.gStrPreferenceFolder & "MathLog.txt", True)
+                                                            log.WriteLine("Error - " & ex.Message & ": Math XML - " & System.IO.Path.GetFileName(xml) & ": " & strEntity & " - " & intCurrent)
+                                                            log.Close()
+                                                            log.Dispose()
                                                         End Try
                                                         ' Progress is counted per active formula here and
                                                         ' once more in the Finally below. A record with 3

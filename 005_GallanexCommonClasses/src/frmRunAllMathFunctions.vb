@@ -263,7 +263,9 @@ Public NotInheritable Class frmRunAllMathFunctions
                 'add birthdate
                 Dim fldBirthDate As Act.Framework.Contacts.ContactFieldDescriptor = Nothing
                 fldBirthDate = Contacts.GetContactFieldDescriptorByANY("Birth Date", gHostApplication.ActFramework)
-                fldBirthDate.SetValue(newc, Convert.ToDateTime(strBirthDate1))
+                If Not String.IsNullOrEmpty(strBirthDate1) Then
+                    fldBirthDate.SetValue(newc, Convert.ToDateTime(strBirthDate1))
+                End If
 
                 newc.SetCompanyLink(cCompany)
 
@@ -310,6 +312,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                 CustomSubEntity.GetFieldDescriptorByANYString("Type", PolicyEntityManager).SetValue(p, strType)
 
                 p.Update()
+                MakePolicy = True
             End If
         Catch ex As Exception
         End Try
@@ -718,14 +721,15 @@ Public NotInheritable Class frmRunAllMathFunctions
                                 ' The descriptor is found by the folder name, so the folder must
                                 ' name an existing custom table.
                                 Dim entityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = gHostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(EntityDesr)
-                                If gEntitytList Is Nothing Then
-                                    gEntitytList = CustomSubEntity.GetEntityList(entityManager, Nothing, Nothing)
+                                Dim customList As CustomEntityList(Of CustomSubEntityGallanex) = gEntitytList
+                                If customList Is Nothing Then
+                                    customList = CustomSubEntity.GetEntityList(entityManager, Nothing, Nothing)
                                 End If
 
 
                                 ' i is the custom record count, which is the divisor for this
                                 ' table's progress percentage.
-                                i = gEntitytList.Count
+                                i = customList.Count
 
                                 Dim cs As Act.Framework.Contacts.ContactList = Nothing
                                 ' The combo text is "None", and upper-casing makes it match
@@ -771,7 +775,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                     cop = gHostFramework.Opportunities.GetOpportunities(Nothing)
                                 End If
 
-                                For Each c As CustomSubEntityGallanex In gEntitytList
+                                For Each c As CustomSubEntityGallanex In customList
                                     Try
                                         ' With Skip on, the contact, company, group and
                                         ' opportunity lists are not consulted. Only the Completed
