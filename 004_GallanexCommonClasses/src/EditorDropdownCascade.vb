@@ -355,8 +355,8 @@ Public Class EditorDropdownCascade
             '...this is a FIRST creation of the edit box...action starts below
             Dim FormselectCustomField As New frmSelectCustomField(HostFramework, FieldDataTypeValue, PanelCascadeGallanex.EntityName, myObjectNamed.Text)
 
-            ' Only OK continues. On Cancel the field stays in the available list.
-            If FormselectCustomField.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' Only OK with a field chosen continues. Otherwise the field stays in the available list.
+            If FormselectCustomField.ShowDialog = Windows.Forms.DialogResult.OK AndAlso FormselectCustomField.GetFieldName <> String.Empty Then
 
                 Try
                     ' EntityName is compared without ToUpper, unlike LinkedTable. A name that is

@@ -9,8 +9,9 @@ Public Class frmSelectCustomField
 
   Public ReadOnly Property GetFieldName() As String
     Get
-      ' Valid only while an item is selected. An empty list leaves SelectedIndex at -1 and
+      ' Empty unless an item is selected. An empty list leaves SelectedIndex at -1 and
       ' SelectedItem at Nothing.
+      If lstFields.SelectedItem Is Nothing Then Return String.Empty
       Return lstFields.SelectedItem.value.ToString()
     End Get
   End Property

@@ -322,10 +322,10 @@ Public Class EditorDropdownCascade
 
                 Dim f As frmSelectCustomField = New frmSelectCustomField(Me.HostFramework, dataType, Me.PanelCascadeGallanex.EntityName)
 
-                If f.ShowDialog() = DialogResult.OK Then
+                If f.ShowDialog() = DialogResult.OK AndAlso f.GetFieldName <> String.Empty Then
                     ' The separator must match the one stripped in Remove and replaced in
-                    ' GetFieldsString. If the picker is cancelled, the field stays unmapped and
-                    ' unmoved.
+                    ' GetFieldsString. If the picker is cancelled or no field is chosen, the
+                    ' field stays unmapped and unmoved.
                     o.Text = o.Text & "   <-into->   " + f.GetFieldName
 
                     aryAvailableFields.Remove(o)

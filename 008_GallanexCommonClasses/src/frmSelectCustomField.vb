@@ -6,7 +6,8 @@ Public Class frmSelectCustomField
 
     Public ReadOnly Property GetFieldName() As String
         Get
-            ' Throws when nothing is selected, as when no field matches the wanted type.
+            ' Empty when nothing is selected, as when no field matches the wanted type.
+            If lstFields.SelectedItem Is Nothing Then Return String.Empty
             Return lstFields.SelectedItem.value.ToString
         End Get
     End Property
