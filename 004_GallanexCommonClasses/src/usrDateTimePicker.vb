@@ -145,12 +145,12 @@ Public Class usrDateTimePicker
                     End If
 
                     ' Every path below sets the final text. 400 days gives Floor(400/365.25)=1
-                    ' year and Round(400/30)=13 minus 12 = 1 month, so "+1y 1m ". 40 days gives
+                    ' year and Floor(400/(365.25/12))=13 minus 12 = 1 month, so "+1y 1m ". 40 days gives
                     ' "+1m 10d". Under a day shows "+0d".
                     If iDays > 365 Then
-                        txtAge.Text = "+" & Convert.ToString(Math.Floor(iDays / 365.25)) & "y " & Convert.ToInt32(Math.Round(iDays / 30) - Math.Floor(iDays / 365.25) * 12).ToString & "m "
+                        txtAge.Text = "+" & Convert.ToString(Math.Floor(iDays / 365.25)) & "y " & Convert.ToInt32(Math.Floor(iDays / (365.25 / 12)) - Math.Floor(iDays / 365.25) * 12).ToString & "m "
                     ElseIf iDays > 30 Then
-                        txtAge.Text = "+" & Convert.ToInt32(Math.Round(iDays / 30)).ToString & "m " & iDays - Convert.ToInt32(Math.Floor(iDays / 30)) * 30 & "d"
+                        txtAge.Text = "+" & Convert.ToInt32(Math.Floor(iDays / 30)).ToString & "m " & iDays - Convert.ToInt32(Math.Floor(iDays / 30)) * 30 & "d"
                     Else
                         txtAge.Text = "+" & iDays - Convert.ToInt32(Math.Floor(iDays / 30)) * 30 & "d"
                     End If
@@ -239,19 +239,21 @@ Public Class usrDateTimePicker
             ' "930a" becomes "930 AM".
             If cboStartTime.Text.ToUpper.IndexOf("AM") = -1 And cboStartTime.Text.ToUpper.IndexOf("A") <> -1 Then cboStartTime.Text = cboStartTime.Text.ToUpper.Replace("A", " AM")
             If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("P") <> -1 Then cboStartTime.Text = cboStartTime.Text.ToUpper.Replace("P", " PM")
-            If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("AM") = -1 Then
-                ' Only hours 13 and later count as afternoon, so text typed during the 12 o'clock
-                ' hour gets AM.
-                If Now.TimeOfDay.Hours > 12 Then
+            If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("AM") = -1 And System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("tt") Then
+                ' Hours 12 and later count as afternoon, so text typed during the 12 o'clock
+                ' hour gets PM.
+                If Now.TimeOfDay.Hours >= 12 Then
                     cboStartTime.Text = cboStartTime.Text & " PM"
                 Else
                     cboStartTime.Text = cboStartTime.Text & " AM"
                 End If
             End If
-            ' These lengths include the designator. "930 AM" (6) becomes "9:30 AM" and "1030 AM"
-            ' (7) becomes "10:30 AM".
+            ' These lengths include the designator. "10 AM" (5) becomes "10:00 AM", "930 AM" (6)
+            ' becomes "9:30 AM" and "1030 AM" (7) becomes "10:30 AM".
             If cboStartTime.Text.ToUpper.IndexOf(":") = -1 Then
-                If cboStartTime.Text.Length = 5 Then
+                If cboStartTime.Text.Length = 5 And cboStartTime.Text.IndexOf(" ") = 2 Then
+                    cboStartTime.Text = cboStartTime.Text.Substring(0, 2) & ":00" & cboStartTime.Text.Substring(2)
+                ElseIf cboStartTime.Text.Length = 5 Then
                     cboStartTime.Text = cboStartTime.Text.Substring(0, 1) & ":" & cboStartTime.Text.Substring(1)
 
                 ElseIf cboStartTime.Text.Length = 6 Then

@@ -139,14 +139,14 @@ Public Class usrDateTimePicker
 					End If
 
 					If iDiffDay > 365 Then
-						' Over a year, years are floor(days / 365.25) and months are round(days /
-						' 30) minus twelve per year. For example, 400 days gives 1 year and
-						' round(13.33) - 12 = 1 month, shown as "+1y 1m ".
-						Me.txtAge.Text = "+" & Convert.ToString(System.Math.Floor(iDiffDay / 365.25)) & "y " & Convert.ToInt32(System.Math.Round(iDiffDay / 30) - System.Math.Floor(iDiffDay / 365.25) * 12).ToString & "m "
+						' Over a year, years are floor(days / 365.25) and months are floor(days /
+						' (365.25 / 12)) minus twelve per year. For example, 400 days gives 1 year and
+						' floor(13.14) - 12 = 1 month, shown as "+1y 1m ".
+						Me.txtAge.Text = "+" & Convert.ToString(System.Math.Floor(iDiffDay / 365.25)) & "y " & Convert.ToInt32(System.Math.Floor(iDiffDay / (365.25 / 12)) - System.Math.Floor(iDiffDay / 365.25) * 12).ToString & "m "
 					ElseIf iDiffDay > 30 Then
-						' From 31 to 365 days, months are rounded and days are the remainder after
-						' whole 30-day blocks. For example, 40 days gives "+1m 10d".
-						Me.txtAge.Text = "+" & Convert.ToInt32(System.Math.Round((CDbl(iDiffDay) / 30))).ToString & "m " & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
+						' From 31 to 365 days, months are whole 30-day blocks and days are the remainder
+						' after them. For example, 40 days gives "+1m 10d".
+						Me.txtAge.Text = "+" & Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))).ToString & "m " & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
 					Else
 						Me.txtAge.Text = "+" & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
 					End If
@@ -221,10 +221,10 @@ Public Class usrDateTimePicker
 				Me.cboStartTime.Text = Me.cboStartTime.Text.ToUpper.Replace("P", " PM")
 			End If
 
-			' With no designator typed, PM is appended only from 13:00 onward by the current
-			' clock, so noon hours get AM.
-			If Me.cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And Me.cboStartTime.Text.ToUpper.IndexOf("AM") = -1 Then
-				If Now.TimeOfDay.Hours > 12 Then
+			' With no designator typed in a 12-hour culture, PM is appended from 12:00 onward by
+			' the current clock, so noon hours get PM.
+			If Me.cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And Me.cboStartTime.Text.ToUpper.IndexOf("AM") = -1 And System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("tt") Then
+				If Now.TimeOfDay.Hours >= 12 Then
 					Me.cboStartTime.Text = Me.cboStartTime.Text + " PM"
 				Else
 					Me.cboStartTime.Text = Me.cboStartTime.Text + " AM"
@@ -236,7 +236,11 @@ Public Class usrDateTimePicker
 			If Me.cboStartTime.Text.ToUpper.IndexOf(":") = -1 Then
 				Select Case Me.cboStartTime.Text.Length
 					Case 5
-						Me.cboStartTime.Text = Me.cboStartTime.Text.Substring(0, 1) + ":" + Me.cboStartTime.Text.Substring(1)
+						If Me.cboStartTime.Text.IndexOf(" ") = 2 Then
+							Me.cboStartTime.Text = Me.cboStartTime.Text.Substring(0, 2) + ":00" + Me.cboStartTime.Text.Substring(2)
+						Else
+							Me.cboStartTime.Text = Me.cboStartTime.Text.Substring(0, 1) + ":" + Me.cboStartTime.Text.Substring(1)
+						End If
 					Case 6
 						Me.cboStartTime.Text = Me.cboStartTime.Text.Substring(0, 1) + ":" + Me.cboStartTime.Text.Substring(1)
 					Case 7
