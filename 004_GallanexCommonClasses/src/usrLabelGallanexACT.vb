@@ -90,6 +90,7 @@ Public Class usrLabelGallanexACT
                 ' Label1's parent is this control, so both layers are made transparent.
                 Me.Label1.Parent.BackColor = Color.Transparent
                 Me.Label1.BackColor = Color.Transparent
+                Return True
             End If
         End With
 
@@ -117,6 +118,7 @@ Public Class usrLabelGallanexACT
                 Me.Label1.Text = cLabel.DisplayName
                 Me.Label1.Parent.BackColor = Color.Transparent
                 Me.Label1.BackColor = Color.Transparent
+                Return True
             End If
         End With
 

@@ -93,6 +93,7 @@ Public Class usrLabelGallanexACT
             ' Parent is this control, since InitializeComponent adds Label1 to its Controls.
             Me.Label1.Parent.BackColor = Color.Transparent
             Me.Label1.BackColor = Color.Transparent
+            Return True
         End If
     End Function
 
@@ -114,6 +115,7 @@ Public Class usrLabelGallanexACT
             Me.Label1.Text = cFD.DisplayName
             Me.Label1.Parent.BackColor = Color.Transparent
             Me.Label1.BackColor = Color.Transparent
+            Return True
         End If
     End Function
 End Class
