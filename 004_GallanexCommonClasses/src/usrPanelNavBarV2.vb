@@ -359,8 +359,8 @@ Public Class usrPanelNavBarV2
         Try
             ' e.g. 1 of 15 
             If bs IsNot Nothing Then
-                ' A single record has nowhere to move, so all four buttons are off.
-                If bs.Count = 1 Then
+                ' A single record or an empty source has nowhere to move, so all four buttons are off.
+                If bs.Count <= 1 Then
                     Me.mnuNavBack.Enabled = Janus.Windows.UI.InheritableBoolean.[False]
                     Me.mnuNavFirst.Enabled = Janus.Windows.UI.InheritableBoolean.[False]
 
@@ -376,8 +376,8 @@ Public Class usrPanelNavBarV2
                         Me.mnuNavNext.Enabled = Janus.Windows.UI.InheritableBoolean.[True]
                         Me.mnuNavLast.Enabled = Janus.Windows.UI.InheritableBoolean.[True]
                     Else
-                        ' With an empty source, Position is -1, so -1 + 1 = 0 = Count and this
-                        ' branch runs.
+                        ' An empty source never gets here, because the Count check above
+                        ' handles it.
                         If (bs.Position + 1) = bs.Count Then
                             ' we are already at the last row so disable
                             Me.mnuNavFirst.Enabled = Janus.Windows.UI.InheritableBoolean.[True]
@@ -537,6 +537,9 @@ Public Class usrPanelNavBarV2
     End Sub
     Private Sub cboLayoutsGridEx_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Passes the Value of the selected item, not its display text.
+        If mnuLayoutDropDown.GetUIComboBox.SelectedItem Is Nothing Then
+            Exit Sub
+        End If
         RaiseEvent LayoutDropDownChanged(mnuLayoutDropDown.GetUIComboBox.SelectedItem.Value.ToString)
     End Sub
 

@@ -246,4 +246,16 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    ''' <summary>The record navigation bar of the edit forms, given a list with no records, turns First, Back, Next and Last off.</summary>
+    <Fact>
+    Sub NavigationBarTurnsEveryMoveOffForAnEmptyList()
+        Using Bar As New usrPanelNavBarV2
+            Bar.UpdateNavBar(New BindingSource(New List(Of String)(), String.Empty), Path.GetTempPath(), Nothing)
+            For Each Name As String In {"mnuNavFirst", "mnuNavBack", "mnuNavNext", "mnuNavLast"}
+                Dim Command As Object = GetType(usrPanelNavBarV2).GetProperty(Name, System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).GetValue(Bar)
+                Assert.False(CBool(Command.GetType().GetProperty("IsEnabled").GetValue(Command)), Name)
+            Next
+        End Using
+    End Sub
+
 End Class
