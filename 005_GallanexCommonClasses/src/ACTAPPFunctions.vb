@@ -176,9 +176,9 @@ Public Class ACTAPPFunctions
       End If
     Catch ex As Exception
       LogError.Write(ex, "AddTabPagetoContact")
-      ' Any exception is logged and still reported as True. Only a missing view control or a
-      ' missing tab host returns False.
-      Return True
+      ' Any exception is logged and reported as False, as are a missing view control and a
+      ' missing tab host.
+      Return False
     End Try
   End Function
   Public Shared Function AddTabPagetoCompany(ByVal TabPage As CustomControls.TabPageGallanex, ByVal ACTViewControl As Control) As Boolean
@@ -205,7 +205,7 @@ Public Class ACTAPPFunctions
       End If
     Catch ex As Exception
       LogError.Write(ex, "AddTabPagetoCompany")
-      Return True
+      Return False
     End Try
   End Function
   Public Shared Function AddTabPagetoGroup(ByVal TabPage As CustomControls.TabPageGallanex, ByVal ACTViewControl As Control) As Boolean
@@ -232,7 +232,7 @@ Public Class ACTAPPFunctions
       End If
     Catch ex As Exception
       LogError.Write(ex, "AddTabPagetoGroup")
-      Return True
+      Return False
     End Try
   End Function
   ''' <summary>
@@ -404,6 +404,7 @@ Public Class ACTAPPFunctions
       End If
 
     Catch ex As Exception
+      LogError.Write(ex, "ACTAPPFunctions:AddMenuItem")
     End Try
   End Sub
   ''Add first menuitem command to a parent
@@ -485,8 +486,8 @@ Public Class ACTAPPFunctions
       ACTAPP.RevokeCommand(urn)
       Dim CommandBarControl As Act.UI.Core.CommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
       If CommandBarControl IsNot Nothing Then
-        If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-          ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(CommandBarControl)
+        If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+          ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(CommandBarControl)
         Else
           ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(CommandBarControl)
         End If
@@ -534,8 +535,8 @@ Public Class ACTAPPFunctions
       ACTAPP.RevokeCommand(urn)
       CommandBar = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
       If Not CommandBar Is Nothing Then
-        If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-          ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(CommandBar)
+        If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+          ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(CommandBar)
         Else
           ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(CommandBar)
         End If
@@ -731,7 +732,7 @@ Public Class ACTAPPFunctions
       If HostApplication.Explorer.CommandBarCollection(sToolBarName) Is Nothing Then Exit Sub
       If RemoveFirstIfExists Then
         If HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection.Contains(sURN) Then
-          Dim CommandBarButton As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap32)
+          Dim CommandBarButton As Act.UI.Core.CommandBarControl = HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection(sURN)
           HostApplication.RevokeCommand(sURN)
           HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection.Remove(CommandBarButton)
         End If
@@ -1174,7 +1175,7 @@ Public Class ACTAPPFunctions
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/lookup/allcontacts", "&All Contacts", "&All " & Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/lookup/contact", "Co&ntacts...", Strings.SingularToPlural(NewMenuText) & "...", ACTAPP, lOriginal)
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/lookup/contactactivity", "Contact Activit&y...", Strings.SingularToPlural(NewMenuText) & " Activit&y...", ACTAPP, lOriginal)
-    ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Strings.SingularToPlural(NewMenuText) & "A By Access...", ACTAPP, lOriginal)
+    ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Strings.SingularToPlural(NewMenuText) & " By Access...", ACTAPP, lOriginal)
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/contact", "&Contacts", Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/contact/new", "&New Contact", "&New " & NewMenuText, ACTAPP, lOriginal)
     ACTAPPFunctions.RenameURN("act-ui://com.act/application/menu/contact/duplicate", "Duplicat&e Contact", "Duplicat&e " & NewMenuText, ACTAPP, lOriginal)
@@ -1314,8 +1315,8 @@ Public Class ACTAPPFunctions
       CommandBarCustomViewBase.Parent = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection
       ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Add(CommandBarCustomViewBase)
       Dim CommandBarNew As Act.UI.Core.CommandBarControl = New Act.UI.Core.CommandBarButton("New " & CustomViewName & "...", "New " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName, Nothing, Nothing)
-      Dim CommandBarModify As Act.UI.Core.CommandBarControl = New Act.UI.Core.CommandBarButton("Modify" & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Nothing, Nothing)
-      Dim CommandBarDelete As Act.UI.Core.CommandBarControl = New Act.UI.Core.CommandBarButton("Delete" & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName, Nothing, Nothing)
+      Dim CommandBarModify As Act.UI.Core.CommandBarControl = New Act.UI.Core.CommandBarButton("Modify " & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Nothing, Nothing)
+      Dim CommandBarDelete As Act.UI.Core.CommandBarControl = New Act.UI.Core.CommandBarButton("Delete " & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName, Nothing, Nothing)
       ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName, Handler, Act.UI.RegisterType.Child)
       ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Handler, Act.UI.RegisterType.Child)
       ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName, Handler, Act.UI.RegisterType.Child)

@@ -563,7 +563,7 @@ Public Class ACTAPPFunctions
                 RemoveMenuItem(urn, ACTAPP)
             End If
 
-            ' Failures in this overload are swallowed without logging.
+            ' Failures in this overload are logged.
             Try
 
                 Dim ParentMenu As CommandBarControl = ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn))
@@ -590,7 +590,7 @@ Public Class ACTAPPFunctions
                 End If
 
             Catch ex As Exception
-
+                LogError.Write(ex, "ACTAPPFunctions:AddMenuItem")
             End Try
 
         End Sub
@@ -694,8 +694,8 @@ Public Class ACTAPPFunctions
                 ' The item is removed from its parent's sub-items, not from the top-level
                 ' collection.
                 If Not oCommandBarControl Is Nothing Then
-                    If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                        ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(7))).RemoveSubItem(oCommandBarControl)
+                    If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                        ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(9))).RemoveSubItem(oCommandBarControl)
                     Else
                         ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)).RemoveSubItem(oCommandBarControl)
                     End If
@@ -757,8 +757,8 @@ Public Class ACTAPPFunctions
                 ACTAPP.RevokeCommand(urn)
                 MenuItem = ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(urn)
                 If Not MenuItem Is Nothing Then
-                    If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                        ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(7))).RemoveSubItem(MenuItem)
+                    If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                        ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(9))).RemoveSubItem(MenuItem)
                     Else
                         ACTAPP.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)).RemoveSubItem(MenuItem)
                     End If
@@ -1035,11 +1035,11 @@ Public Class ACTAPPFunctions
                 If HostApplication.Explorer.CommandBarCollection.Item(sToolBarName) Is Nothing Then
                     Exit Sub
                 End If
-                ' Removal uses a newly built button carrying the same URN, not the one already on
-                ' the bar. Any failure here is only logged, so the add below still runs.
+                ' Removal takes the button already on the bar under this URN. Any failure here is
+                ' only logged, so the add below still runs.
                 If RemoveFirstIfExists = True Then
                     If HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Contains(sURN) Then
-                        Dim objCMDBarBtnr As CommandBarButton = New CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap32)
+                        Dim objCMDBarBtnr As CommandBarControl = HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Item(sURN)
                         HostApplication.RevokeCommand(sURN)
                         HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Remove(objCMDBarBtnr)
                     End If
@@ -1628,7 +1628,7 @@ Public Class ACTAPPFunctions
         RenameURN("act-ui://com.act/application/menu/lookup/allcontacts", "&All Contacts", "&All " & Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/lookup/contact", "Co&ntacts...", Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText) & "...", ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/lookup/contactactivity", "Contact Activit&y...", Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText) & " Activit&y...", ACTAPP, lOriginal)
-        RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText) & "A By Access...", ACTAPP, lOriginal)
+        RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText) & " By Access...", ACTAPP, lOriginal)
 
         RenameURN("act-ui://com.act/application/menu/contact", "&Contacts", Gallanex.Common.Utilities.Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/contact/new", "&New Contact", "&New " & NewMenuText, ACTAPP, lOriginal)
@@ -1788,9 +1788,9 @@ Public Class ACTAPPFunctions
             ' registered for all three, so it has to tell them apart by URN.
             SubMenuItem = New CommandBarButton("New " & CustomViewName & "...", "New " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName, Nothing, Nothing)
             Dim SubMenuItemMo As CommandBarControl
-            SubMenuItemMo = New CommandBarButton("Modify" & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Nothing, Nothing)
+            SubMenuItemMo = New CommandBarButton("Modify " & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Nothing, Nothing)
             Dim SubMenuItemDel As CommandBarControl
-            SubMenuItemDel = New CommandBarButton("Delete" & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName, Nothing, Nothing)
+            SubMenuItemDel = New CommandBarButton("Delete " & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName, Nothing, Nothing)
             'This is the URL that ACT sends along when it thinks you have selected this menu item.
             ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName, Handler, RegisterType.MenuItem)
             ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Handler, RegisterType.MenuItem)

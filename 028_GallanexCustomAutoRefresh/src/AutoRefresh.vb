@@ -300,8 +300,8 @@ Public Class AutoRefresh
             ACTAPP.RevokeCommand(urn)
             item = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
             If Not item Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(item)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(item)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(item)
                 End If

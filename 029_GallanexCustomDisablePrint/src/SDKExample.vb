@@ -430,8 +430,8 @@ Public Class SDKExample
             cb = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
 
             If (cb IsNot Nothing) Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(cb)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(cb)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(cb)
                 End If

@@ -583,8 +583,8 @@ Public Class DPIFixer
             ACTAPP.RevokeCommand(urn)
             cbc = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(urn)
             If Not cbc Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(7))).RemoveSubItem(cbc)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(9))).RemoveSubItem(cbc)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)).RemoveSubItem(cbc)
                 End If

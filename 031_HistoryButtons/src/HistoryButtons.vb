@@ -493,8 +493,8 @@ Public Class HistoryButtons
             ACTAPP.RevokeCommand(urn)
             Dim MenuControl As CommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
             If Not MenuControl Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(MenuControl)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(MenuControl)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(MenuControl)
                 End If

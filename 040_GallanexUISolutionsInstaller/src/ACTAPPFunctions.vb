@@ -56,7 +56,7 @@ Public Class ACTAPPFunctions
         End Try
     End Sub
     ''' <summary>
-    ''' Unlike AddSubMenuItem, this overload swallows every failure without logging.
+    ''' Like AddSubMenuItem, this overload logs every failure.
     ''' </summary>
     Public Shared Sub AddMenuItem(ByVal urn As String, _
                                   ByVal MenuText As String, _
@@ -97,7 +97,7 @@ Public Class ACTAPPFunctions
                 End If
             End If
         Catch ex As Exception
-
+            Gallanex.Common.Utilities.LogError.Write(ex, "ACTAPPFunctions:AddMenuItem")
         End Try
     End Sub
     Public Shared Sub AddMenuItem(ByVal urn As String, _
@@ -200,8 +200,8 @@ Public Class ACTAPPFunctions
 
             Dim oMenuCommandBarControl As Act.UI.Core.CommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
             If Not oMenuCommandBarControl Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(oMenuCommandBarControl)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(oMenuCommandBarControl)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(oMenuCommandBarControl)
                 End If
@@ -263,8 +263,8 @@ Public Class ACTAPPFunctions
             ' is removed again as a sub item of its parent.
             oMenuCommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
             If Not oMenuCommandBarControl Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(7))).RemoveSubItem(oMenuCommandBarControl)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn.Substring(9))).RemoveSubItem(oMenuCommandBarControl)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(oMenuCommandBarControl)
                 End If

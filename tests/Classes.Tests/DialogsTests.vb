@@ -162,4 +162,39 @@ Public Class DialogsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A menu item replaced by its "GALLANEX:" copy and then restored: the copy leaves the menu and the original shows again.
+    ''' </summary>
+    <Fact>
+    Sub RestoringAReplacedMenuItemRemovesTheCopy()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Urn As String = "act-ui://com.act/application/menu/file/print"
+            ACTAPPFunctions.ReplaceMenuItem(Urn, "Print...", Sub(Command As String)
+                                                             End Sub, App)
+            Assert.True(ACTAPPFunctions.MenuItemExists("GALLANEX:" & Urn, App))
+            ACTAPPFunctions.RestoreMenuItem(Urn, App)
+            Assert.False(ACTAPPFunctions.MenuItemExists("GALLANEX:" & Urn, App))
+            Assert.True(App.Explorer.CommandBarCollection.Item("Connected Menus").ControlCollection.Item(Urn).IsVisible)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A toolbar button added again with RemoveFirstIfExists takes the place of the one already there.
+    ''' </summary>
+    <Fact>
+    Sub ToolbarButtonAddedAgainWithRemoveFirstReplacesTheOldOne()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Urn As String = "act-ui://com.gallanex/toolbar/contactdetail/test"
+            ACTAPPFunctions.AddToolBarItem("Contact Detail Toolbar", Urn, "Old", "Old", Nothing, Nothing, App, False)
+            ACTAPPFunctions.AddToolBarItem("Contact Detail Toolbar", Urn, "New", "New", Nothing, Nothing, App, True)
+            Assert.Equal("New", App.Explorer.CommandBarCollection.Item("Contact Detail Toolbar").ControlCollection.Item(Urn).Text)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
