@@ -166,7 +166,7 @@ Partial Public Class Activities
 
                                 ' CUSTOM "GROUPS" field
                                 ' get groups and build string
-                                Select Case (Column.DataMember.ToUpper())
+                                Select Case (Column.DataMember.Substring("FLD_CUSTOM ".Length).ToUpper())
                                     Case "GROUPS"
                                         For Each Group As Act.Framework.Groups.Group In HostFramework.Groups.GetGroupsByStaticContact(CurrentContact)
                                             contactHits = contactHits & IIf(contactHits = String.Empty, "", ",") & Group.Name
@@ -470,7 +470,7 @@ Partial Public Class Activities
             cRow.Item("ACTIVITY ScheduledWithPhoneExt") = cActivity.ScheduledWithPhoneExt
             cRow.Item("ACTIVITY SourceId") = cActivity.SourceId.ToString
 
-            cRow.Item("ACTIVITY StartTime") = cActivity.StartTime
+            If Not cActivity.IsTimeless Then cRow.Item("ACTIVITY StartTime") = cActivity.StartTime
             Dim t As New System.Globalization.GregorianCalendar
             ' Week numbers come from OccurTime, not StartTime. Week 1 is the week that holds 1
             ' January, and weeks start on Monday. Example: if 1 January is a Sunday, it is week 1
@@ -673,6 +673,7 @@ Partial Public Class Activities
 
                                 If hfd.ACTFieldType = FieldDataType.Text Or hfd.DisplayName = "Details" Then
                                     Dim value As String = CStr(hfd.GetValue(cHistory))
+                                    If value Is Nothing Then value = String.Empty
 
 
                                     If value.StartsWith("{\rtf") Then

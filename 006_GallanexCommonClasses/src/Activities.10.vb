@@ -137,7 +137,7 @@ Partial Public Class Activities
                         For Each cContact As Act.Framework.Activities.ActivityContact In cActivity.ActivityContacts
                             If cColumn.DataMember.ToString.StartsWith("FLD_CUSTOM ") Then
                                 Dim cCurrentContact As Act.Framework.Contacts.Contact = GetCurrentContact(HostApplication, HostFramework, cContact.Key.ToString, False)
-                                Select Case cColumn.DataMember.ToUpper
+                                Select Case cColumn.DataMember.Substring("FLD_CUSTOM ".Length).ToUpper
                                     Case "GROUPS"
                                         For Each cGroup As Act.Framework.Groups.Group In HostFramework.Groups.GetGroupsByStaticContact(cCurrentContact, Nothing)
                                             cText = cText & IIf(cText = String.Empty, "", ",") & cGroup.Name
@@ -400,7 +400,7 @@ Partial Public Class Activities
             cRow("ACTIVITY ScheduledWithPhoneExt") = cActivity.ScheduledWithPhoneExt
             cRow("ACTIVITY SourceId") = cActivity.SourceId.ToString
 
-            cRow("ACTIVITY StartTime") = cActivity.StartTime
+            If Not cActivity.IsTimeless Then cRow("ACTIVITY StartTime") = cActivity.StartTime
 
             'ACTIVITY StartTimeWeek
             Dim myCal As Globalization.Calendar = New Globalization.GregorianCalendar
