@@ -274,6 +274,7 @@ Partial Public Class Activities
                                     End If
 
                                 Catch ex As Exception
+                                    LogError.Write(ex, "FormatRow:Visible:CONTACT")
                                 End Try
 
                             Else
@@ -412,8 +413,8 @@ Partial Public Class Activities
                             End If
                         Catch ex As Exception
                             ' Only failures in the field-based CONTACT columns reach this log. The
-                            ' inner Catch around the three contact-list columns swallows their
-                            ' failures without logging.
+                            ' inner Catch around the three contact-list columns logs their
+                            ' failures itself.
                             LogError.Write(ex, "FormatRow:Visible:CONTACT")
                         End Try
 
@@ -468,7 +469,7 @@ Partial Public Class Activities
                                         Case FieldDataType.SmallText
                                             ' For text fields only the first company's value is
                                             ' shown.
-                                            If CompanyFieldDescriptor.GetValue(cCompanyList(0)) _
+                                            If cCompanyList.Count > 0 AndAlso CompanyFieldDescriptor.GetValue(cCompanyList(0)) _
                                         IsNot Nothing Then
                                                 Dim val As String = CStr(CompanyFieldDescriptor.GetValue(cCompanyList(0)))
 
@@ -568,7 +569,7 @@ Partial Public Class Activities
                                     Select Case GroupFieldDescriptor.ACTFieldType
                                         Case FieldDataType.BinaryBLOB
                                         Case FieldDataType.SmallText
-                                            If GroupFieldDescriptor.GetValue(cGroupList(0)) IsNot Nothing Then
+                                            If cGroupList.Count > 0 AndAlso GroupFieldDescriptor.GetValue(cGroupList(0)) IsNot Nothing Then
                                                 Dim val As String = CStr(GroupFieldDescriptor.GetValue(cGroupList(0)))
 
                                                 If val.StartsWith("{\rtf") Then
@@ -652,7 +653,7 @@ Partial Public Class Activities
                                     Select Case OpportunityFieldDescriptor.ACTFieldType
                                         Case FieldDataType.BinaryBLOB
                                         Case FieldDataType.SmallText
-                                            If OpportunityFieldDescriptor.GetValue(cOpportunityList(0)) IsNot Nothing _
+                                            If cOpportunityList.Count > 0 AndAlso OpportunityFieldDescriptor.GetValue(cOpportunityList(0)) IsNot Nothing _
                                         Then
                                                 Dim val As String =
                                                     CStr(OpportunityFieldDescriptor.GetValue(cOpportunityList(0)))
@@ -737,8 +738,8 @@ Partial Public Class Activities
                                                                                         HostFramework)
                                         If ContactTimeZoneFD IsNot Nothing Then
                                             ' The shift is the first linked contact's stored
-                                            ' offset minus this machine's UTC offset for today's
-                                            ' date, in whole hours. A contact value of 2 on a +1
+                                            ' offset minus this machine's UTC offset at the
+                                            ' activity's time, in whole hours. A contact value of 2 on a +1
                                             ' machine moves the time forward one hour; a value of
                                             ' -5 on the same machine moves it back six.
                                             ' TimeSpan.Hours drops the minutes, so a +5:30 machine
@@ -748,7 +749,7 @@ Partial Public Class Activities
                                             cRow.Item(GridexColumn.DataMember) =
                                                 CurrentActivity.OccurTime.AddHours(
                                                     (Convert.ToInt32(ContactTimeZoneFD.GetValue(cContactList(0))) -
-                                                     TimeZone.CurrentTimeZone.GetUtcOffset(Now.Date).Hours))
+                                                     TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).Hours))
 
                                         End If
                                     End If
@@ -1197,14 +1198,14 @@ cRow.Item(GridexColumn.DataMember) = ActivityFieldDescriptor.GetValue(Act)
 
                         Try
 
-                            ' Extended columns are also looked up in ProjectEntityManager using
+                            ' Extended columns are looked up in EntityManagerActivityEntended using
                             ' the full data member, and the result is cached in the Tag.
                             If TypeOf GridexColumn.Tag Is CustomEntityFieldDescriptor Then
                                 CustomEntityFieldDescriptor = CType(GridexColumn.Tag, CustomEntityFieldDescriptor)
                             Else
                                 CustomEntityFieldDescriptor =
                                     CustomSubEntity.GetFieldDescriptorByANYString(GridexColumn.DataMember,
-                                                                                  ProjectEntityManager)
+                                                                                  EntityManagerActivityEntended)
                                 GridexColumn.Tag = CustomEntityFieldDescriptor
                             End If
                             If ActivityEntendedSubEntity Is Nothing Then

@@ -266,7 +266,7 @@ Partial Public Class Activities
                                     End If
 
                                 Catch ex As Exception
-
+                                    LogError.Write(ex, "FormatRow:Visible:CONTACT")
                                 End Try
                             Else
                                 ' For any other CONTACT column the descriptor must already be
@@ -454,7 +454,7 @@ Partial Public Class Activities
                                         Case Database.FieldDataType.Image
 
                                         Case Database.FieldDataType.Memo
-                                            If Not oCompanyFieldDescriptor.GetValue(oCompanyList(0)) Is Nothing Then
+                                            If oCompanyList.Count > 0 AndAlso Not oCompanyFieldDescriptor.GetValue(oCompanyList(0)) Is Nothing Then
                                                 Dim field As String = CStr(oCompanyFieldDescriptor.GetValue(oCompanyList(0)))
                                                 field = RTF.ConvertMEMOtoASC(field, RTFTextBox)
                                                 cRow(cColumn.DataMember) = field
@@ -552,7 +552,7 @@ Partial Public Class Activities
                                         Case Database.FieldDataType.Image
 
                                         Case Database.FieldDataType.Memo
-                                            If Not oGroupFieldDescriptor.GetValue(oGroupList(0)) Is Nothing Then
+                                            If oGroupList.Count > 0 AndAlso Not oGroupFieldDescriptor.GetValue(oGroupList(0)) Is Nothing Then
                                                 Dim field As String = CStr(oGroupFieldDescriptor.GetValue(oGroupList(0)))
                                                 field = RTF.ConvertMEMOtoASC(field, RTFTextBox)
                                                 cRow(cColumn.DataMember) = field
@@ -640,7 +640,7 @@ Partial Public Class Activities
                                         Case Database.FieldDataType.Image
 
                                         Case Database.FieldDataType.Memo
-                                            If Not oOpportunityFieldDescriptor.GetValue(oOpportunityList(0)) Is Nothing Then
+                                            If oOpportunityList.Count > 0 AndAlso Not oOpportunityFieldDescriptor.GetValue(oOpportunityList(0)) Is Nothing Then
                                                 Dim field As String = CStr(oOpportunityFieldDescriptor.GetValue(oOpportunityList(0)))
                                                 field = RTF.ConvertMEMOtoASC(field, RTFTextBox)
                                                 cRow(cColumn.DataMember) = field
@@ -723,9 +723,9 @@ Partial Public Class Activities
                                             ' offset hours. For example, a contact value of -5
                                             ' with a local offset of +1 shifts the time by -6
                                             ' hours. .Hours drops minutes, so a +5:30 offset
-                                            ' counts as 5. The local offset is taken for today's
-                                            ' date, not the activity's date.
-                                            cRow(cColumn.DataMember) = CurrentActivity.OccurTime.AddHours(Convert.ToInt32(UTCcode.GetValue(oContactList(0))) - TimeZone.CurrentTimeZone.GetUtcOffset(Now.Date).Hours)
+                                            ' counts as 5. The local offset is taken at the
+                                            ' activity's time.
+                                            cRow(cColumn.DataMember) = CurrentActivity.OccurTime.AddHours(Convert.ToInt32(UTCcode.GetValue(oContactList(0))) - TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).Hours)
                                         End If
                                     End If
 
@@ -1134,9 +1134,9 @@ Partial Public Class Activities
                             If TypeOf cColumn.Tag Is CustomEntityFieldDescriptor Then
                                 oCustomEntityFieldDescriptor = CType(cColumn.Tag, CustomEntityFieldDescriptor)
                             Else
-                                ' The descriptor comes from ProjectEntityManager, while the
-                                ' values below are read from ActivityEntendedSubEntity.
-                                oCustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(cColumn.DataMember, ProjectEntityManager)
+                                ' The descriptor comes from EntityManagerActivityEntended, as
+                                ' the values below are read from ActivityEntendedSubEntity.
+                                oCustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(cColumn.DataMember, EntityManagerActivityEntended)
                                 cColumn.Tag = oCustomEntityFieldDescriptor
 
                             End If
