@@ -143,7 +143,7 @@ Partial Public Class Activities
                                 ' The contact is looked up again for every visible column of every
                                 ' attendee, so cost grows with columns times contacts.
                                 currentTabContact = GetCurrentContact(HostApplication, HostFramework, ac.Key.ToString, False)
-                                Select Case cGridColumn.DataMember.ToUpper
+                                Select Case cGridColumn.DataMember.ToUpper.Substring("FLD_CUSTOM ".Length)
                                     Case "GROUPS"
                                         For Each acf As Group In HostFramework.Groups.GetGroupsByStaticContact(currentTabContact)
                                             cValueToDisplay = cValueToDisplay & IIf(cValueToDisplay = String.Empty, "", ",") & acf.Name
