@@ -18,7 +18,7 @@ Partial Public Class Activities
             cRow("ACTIVITY AnnualDate") = lAnnualOccurance
             cRow("ACTIVITY ACCESSORID") = oContact.ID
             cRow("ACTIVITY AccessorName") = oContact.LastEditor
-            cRow("ACTIVITY AccessorName") = oContact.LastModified
+            cRow("ACTIVITY EditDate") = oContact.LastModified
             cRow("ACTIVITY AccessorActivityId") = oContact.ID
             cRow("ACTIVITY ActivityId") = oContact.ID
             cRow("ACTIVITY ActivityIdString") = oContact.ID.ToString
@@ -273,7 +273,7 @@ Partial Public Class Activities
     ''' </summary>
     Public Shared Function GetCurrentContacts(ByRef HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityContactCollection As Act.Framework.Activities.ActivityContactCollection, ByVal SetCurrent As Boolean) As Act.Framework.Contacts.ContactList
         Try
-            Dim cIDs(ActivityContactCollection.Count) As Guid
+            Dim cIDs(ActivityContactCollection.Count - 1) As Guid
             Dim x As Integer = 0
 
             For Each lContact As Act.Framework.Activities.ActivityContact In ActivityContactCollection
@@ -450,7 +450,7 @@ Partial Public Class Activities
         Try
             Dim x As Integer
 
-            x = activity.ActivityContacts.Count
+            x = activity.ActivityContacts.Count - 1
 
             Dim cIDs(x) As Guid
             Dim y As Integer = 0

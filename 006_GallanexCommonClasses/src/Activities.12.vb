@@ -32,7 +32,7 @@ Partial Public Class Activities
 			'EventOccurrence can be annual
 			cRow.Item("ACTIVITY ACCESSORID") = oContact.ID()
 			cRow.Item("ACTIVITY AccessorName") = oContact.LastEditor()
-			cRow.Item("ACTIVITY AccessorName") = oContact.LastModified
+			cRow.Item("ACTIVITY EditDate") = oContact.LastModified
 			cRow.Item("ACTIVITY AccessorActivityId") = oContact.ID()
 
 			' Every ID column takes the contact's ID. Two date fields on the same contact
@@ -361,7 +361,7 @@ Partial Public Class Activities
 		Try
 			'should can condense GetCurrentContact by not setting by using this maytbe do later
 
-			Dim cLingQuiresID As Guid() = New Guid(ActivityContactCollection.Count()) {}
+			Dim cLingQuiresID As Guid() = New Guid(ActivityContactCollection.Count() - 1) {}
 
 			Dim llCount As Integer = 0
 
@@ -584,7 +584,7 @@ Partial Public Class Activities
 
 			Dim cContactIDS As Guid()
 
-			cContactIDS = New Guid(activity.ActivityContacts.Count()) {}
+			cContactIDS = New Guid(activity.ActivityContacts.Count() - 1) {}
 
 			Dim lCount As Integer = 0
 			Dim ActivityContact As Act.Framework.Activities.ActivityContact

@@ -56,9 +56,9 @@ Partial Public Class Activities
 
 
         Try
-            ' VB array bounds are upper bounds, so this array has Count() + 1 slots, and only the
-            ' first Count() are filled by the loop.
-            Dim ContactsOrderedSame(ActivityTemplate.ActivityContacts.Count()) As Guid
+            ' VB array bounds are upper bounds, so this array has Count() slots, all filled by
+            ' the loop.
+            Dim ContactsOrderedSame(ActivityTemplate.ActivityContacts.Count() - 1) As Guid
             Dim activityContact As ActivityContact
             Dim iCount As Integer = 0
 
@@ -132,8 +132,8 @@ Partial Public Class Activities
         Dim contactList As Act.Framework.Contacts.ContactList
 
         Try
-            ' As in the template overload, this is an upper bound, giving Count() + 1 slots.
-            ReDim contactsArray(activity.ActivityContacts.Count())
+            ' As in the template overload, this is an upper bound, giving Count() slots.
+            ReDim contactsArray(activity.ActivityContacts.Count() - 1)
             Dim activityContact As ActivityContact
             Dim iCount As Integer = 0
 
@@ -218,6 +218,7 @@ Partial Public Class Activities
 
             For i = 0 To m_grid.RowCount - 1
                 m_gridExRow = m_grid.GetRow(i)
+                If m_gridExRow.RowType <> RowType.Record Then Continue For
                 ' The grid's data source must expose an "ACTIVITY ActivityId" column holding the
                 ' activity Guid.
                 lActivity = Activities.GetActivityByGuid(HostFramework, m_gridExRow.DataRow("ACTIVITY ActivityId"), Act.Framework.Activities.FirstInstanceRestriction.All, lIsOrganizers)
