@@ -30,7 +30,7 @@ Partial Public Class Activities
         Try
 
             Dim aryContacts() As Guid
-            ReDim aryContacts(ActivityTemplate.ActivityContacts.Count)
+            ReDim aryContacts(ActivityTemplate.ActivityContacts.Count - 1)
 
             Dim lContact As ActivityContact
             Dim iCounter As Integer = 0
@@ -84,7 +84,7 @@ Partial Public Class Activities
         Try
 
             Dim aryContacts() As Guid
-            ReDim aryContacts(activity.ActivityContacts.Count)
+            ReDim aryContacts(activity.ActivityContacts.Count - 1)
 
             Dim lContact As ActivityContact
             Dim iCounter As Integer = 0
@@ -148,6 +148,9 @@ Partial Public Class Activities
             For iLoop As Integer = 0 To m_grid.RowCount - 1
 
                 Dim row As GridEXRow = m_grid.GetRow(iLoop)
+                If row.RowType <> RowType.Record Then
+                    Continue For
+                End If
 
                 oActivity = GetActivityByGuid(HostFramework, row.DataRow.Item("ACTIVITY ActivityId"), 2, lIsOrganizers)
 
