@@ -685,7 +685,7 @@ Partial Public Class Activities
             Throw (ex)
         End Try
 
-        Return True
+        Return False
 
     End Function
 
@@ -708,7 +708,7 @@ Partial Public Class Activities
             Throw (ex)
         End Try
 
-        Return True
+        Return False
 
     End Function
 
