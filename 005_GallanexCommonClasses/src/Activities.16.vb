@@ -77,10 +77,10 @@ Partial Public Class Activities
 
                     ' The RichTextBox is used only to parse the RTF, and its Text property yields
                     ' the plain text with the formatting removed.
-                    Dim rtb As System.Windows.Forms.RichTextBox
-                    rtb = New System.Windows.Forms.RichTextBox()
-                    rtb.Rtf = CurrentActivity.Details
-                    sReturnValue = rtb.Text
+                    Using rtb As New System.Windows.Forms.RichTextBox()
+                        rtb.Rtf = CurrentActivity.Details
+                        sReturnValue = rtb.Text
+                    End Using
 
                 ElseIf CurrentActivity.Details.StartsWith("<!DOCTYPE html") = True Then
                     sReturnValue = RTF.ConvertHTMLtoTXT(CurrentActivity.Details)
