@@ -142,13 +142,14 @@ Partial Public Class Activities
           Case "ACTIVITY UseAllDayBanner" : Return Activity.UseAllDayBanner.ToString
 
           Case Else
-            ' The ListDisplay cases exist only in the non-timeless branch. For a timeless activity
-            ' those names match nothing here and go on to the privacy check.
+            ' For a timeless activity the ListDisplay cases return the Timeless label; the
+            ' non-timeless branch formats the times.
             If Activity.IsTimeless Then
               Select Case FieldName
                 Case "ACTIVITY OccurTime" : Return Activity.OccurTime.ToString
                 Case "ACTIVITY OccurEndTime" : Return Activity.OccurEndTime.ToString
                 Case "ACTIVITY EndTime" : Return Activity.EndTime.ToString
+                Case "ACTIVITY ListDisplayOccurTime", "ACTIVITY ListDisplayOccurEndTime" : Return "Timeless"
                 Case "ACTIVITY StartTime" : Return DateString.GetFormattedTime(Activity.StartTime.ToShortTimeString, HourFormat)
                 Case "ACTIVITY TimeAndDurationString"
                   ' The output has the form "start - end [duration]", with each time formatted for
@@ -161,6 +162,7 @@ Partial Public Class Activities
               Select Case FieldName
                 Case "ACTIVITY OccurTime" : Return Activity.OccurTime.ToString
                 Case "ACTIVITY OccurEndTime" : Return Activity.OccurEndTime.ToString
+                Case "ACTIVITY EndTime" : Return Activity.EndTime.ToString
                 Case "ACTIVITY ListDisplayOccurTime"
                   If Activity.IsTimeless Then Return "Timeless"
                   Return DateString.GetFormattedTime(Activity.ListDisplayOccurTime, HourFormat)
@@ -314,7 +316,7 @@ Partial Public Class Activities
                 Dim strResult As String = String.Empty
                 Try
                   For Each cnt As Act.Framework.Contacts.Contact In ActivityContactList
-                    If Not fd.GetValue(cnt) = Nothing Then
+                    If fd.GetValue(cnt) IsNot Nothing Then
                       ' Values are joined with ", ", and an empty value still adds a separator
                       ' once text exists. For example, "A", Nothing, "C" gives "A, , C". Empty
                       ' values before the first real one leave no trace: Nothing, "B" gives "B".

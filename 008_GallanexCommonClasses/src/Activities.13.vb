@@ -143,14 +143,14 @@ Partial Public Class Activities
                     Case "ACTIVITY TypeName" : Return Activity.TypeName.ToString()
                     Case "ACTIVITY UseAllDayBanner" : Return Activity.UseAllDayBanner.ToString()
                 End Select
-                ' The ListDisplayOccurTime and ListDisplayOccurEndTime cases exist only in the
-                ' non-timeless set. For a timeless activity those names fall through and end as an
-                ' empty string unless they are caught after the privacy check.
+                ' For a timeless activity the ListDisplayOccurTime and ListDisplayOccurEndTime
+                ' cases return the Timeless label; the non-timeless set formats the times.
                 If Activity.IsTimeless Then
                     Select Case FieldName
                         Case "ACTIVITY OccurTime" : Return Activity.OccurTime.ToString
                         Case "ACTIVITY OccurEndTime" : Return Activity.OccurEndTime.ToString
                         Case "ACTIVITY EndTime" : Return Activity.EndTime.ToString
+                        Case "ACTIVITY ListDisplayOccurTime", "ACTIVITY ListDisplayOccurEndTime" : Return "Timeless"
                         Case "ACTIVITY StartTime" : Return DateString.GetFormattedTime(Activity.StartTime.ToShortTimeString, HourFormat)
                         ' The result reads as start time, " - ", end time, then Duration in square
                         ' brackets. Both times go through the chosen HourFormat.
@@ -161,6 +161,7 @@ Partial Public Class Activities
                     Select Case FieldName
                         Case "ACTIVITY OccurTime" : Return Activity.OccurTime.ToString
                         Case "ACTIVITY OccurEndTime" : Return Activity.OccurEndTime.ToString
+                        Case "ACTIVITY EndTime" : Return Activity.EndTime.ToString
                         Case "ACTIVITY ListDisplayOccurTime" : If Activity.IsTimeless Then Return "Timeless" Else Return DateString.GetFormattedTime(Activity.ListDisplayOccurTime, HourFormat)
                         Case "ACTIVITY ListDisplayOccurEndTime" : If Activity.IsTimeless Then Return "Timeless" Else Return DateString.GetFormattedTime(Activity.ListDisplayOccurEndTime, HourFormat)
                         Case "ACTIVITY TimeAndDurationString" : Return String.Concat(DateString.GetFormattedTime(Activity.StartTime.ToShortTimeString, HourFormat), " - ", DateString.GetFormattedTime(Activity.EndTime.ToShortTimeString, HourFormat), " [", Activity.Duration, "]")
@@ -261,12 +262,11 @@ Partial Public Class Activities
                                 Dim contactvalue As String = String.Empty
                                 Try
                                     For Each c As Contact In ActivityContactList
-                                        ' In VB an empty string equals Nothing, so empty values
-                                        ' take the Else path. That path still adds a separator
-                                        ' once text exists. Values "A", Nothing, "B" give "A, ,
+                                        ' An empty value still adds a separator once text
+                                        ' exists. Values "A", Nothing, "B" give "A, ,
                                         ' B", while a leading empty value leaves no mark: Nothing,
                                         ' "B" gives "B".
-                                        If Not ContactField.GetValue(c) = Nothing Then
+                                        If ContactField.GetValue(c) IsNot Nothing Then
                                             contactvalue = IIf(contactvalue = String.Empty, "", contactvalue + ", ") + (ContactField.GetValue(c)).ToString
                                         Else
                                             contactvalue = IIf(contactvalue = String.Empty, "", contactvalue + ", ") + String.Empty
