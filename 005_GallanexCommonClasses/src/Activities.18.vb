@@ -143,21 +143,21 @@ Partial Public Class Activities
 
                 Case FieldDataType.Currency
                     Try
-                        intValue = CInt(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
-                        If intValue = 0 Then
+                        Dim decValue As Decimal = CDec(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
+                        If decValue = 0 Then
                             sReturnValue = ""
                         Else
-                            sReturnValue = intValue.ToString("c")
+                            sReturnValue = decValue.ToString("c")
                         End If
                     Catch ex As Exception
                     End Try
                 Case FieldDataType.Float
                     Try
-                        intValue = CInt(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
-                        If intValue = 0 Then
+                        Dim dblValue As Double = CDbl(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
+                        If dblValue = 0 Then
                             sReturnValue = ""
                         Else
-                            sReturnValue = intValue.ToString("d")
+                            sReturnValue = dblValue.ToString()
                         End If
                     Catch ex As Exception
                     End Try
@@ -223,9 +223,10 @@ Partial Public Class Activities
                 If sReturnValue.StartsWith("{\rtf") Then
                     ' The RichTextBox is used only to parse the markup: assigning Rtf and reading
                     ' Text yields the plain text.
-                    Dim ltemp As New RichTextBox
-                    ltemp.Rtf = sReturnValue
-                    sReturnValue = ltemp.Text
+                    Using ltemp As New RichTextBox
+                        ltemp.Rtf = sReturnValue
+                        sReturnValue = ltemp.Text
+                    End Using
                 ElseIf sReturnValue.StartsWith("<!DOCTYPE html") Then
                     sReturnValue = RTF.ConvertHTMLtoTXT(sReturnValue)
                 ElseIf sReturnValue.ToString.Contains("</span>") Then

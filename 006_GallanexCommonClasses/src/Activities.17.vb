@@ -158,14 +158,14 @@ Partial Public Class Activities
 
                     Case FieldDataType.CURRENCY
                         Try
-                            ReturnedIntegerValue = CInt(FieldDescriptor.GetValue(CurrentActivity))
+                            Dim ReturnedDecimalValue As Decimal = CDec(FieldDescriptor.GetValue(CurrentActivity))
 
-                            If ReturnedIntegerValue = 0 Then
+                            If ReturnedDecimalValue = 0 Then
                                 ReturnString = ""
                             Else
                                 ' The "c" format follows the current culture. For example,
                                 ' 1234 gives "$1,234.00" under en-US.
-                                ReturnString = ReturnedIntegerValue.ToString("c")
+                                ReturnString = ReturnedDecimalValue.ToString("c")
                             End If
                         Catch
                         End Try
