@@ -143,8 +143,7 @@ Partial Public Class Activities
         Return Nothing
     End Function
     ''' <summary>
-    ''' Here the unsaved template, not a stored Activity, is passed to the extended editor, with no
-    ''' Update or reload first.
+    ''' Here the template is stored and read back as an Activity before the extended editor opens.
     ''' </summary>
     Public Shared Function NewActivity(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, EntityDataMode As GallanexEnumorators.EntityDataMode, ByVal aActivityType As Act.Framework.Activities.ActivityType, ByVal cEditStyle As EditStyle, cEntityManagerExtended As CustomSubEntityManager(Of CustomSubEntityGallanex), cEntityManagerRelation As CustomSubEntityManager(Of CustomSubEntityGallanex), cContactList As Act.Framework.Contacts.ContactList) As Act.Framework.Activities.Activity
         Try
@@ -160,7 +159,9 @@ Partial Public Class Activities
                     cActivityTemplate.ActivityContacts = New ActivityContactCollection(cContactList)
                     SetContactsandAssociations(HostApplication, HostFramework, cActivityTemplate, cContactList)
                     lSuccess = True
-                    If EditActivityExtened(HostApplication, HostFramework, EntityDataMode, cActivityTemplate, True, cEntityManagerExtended, cEntityManagerRelation) Then
+                    cActivityTemplate.Update()
+                    nActivity = GetActivityByGuid(HostFramework, cActivityTemplate.ActivityId, FirstInstanceRestriction.FirstInstance, True)
+                    If EditActivityExtened(HostApplication, HostFramework, EntityDataMode, nActivity, True, cEntityManagerExtended, cEntityManagerRelation) Then
                         Return nActivity
                     Else
                         Return Nothing

@@ -107,9 +107,9 @@ Partial Public Class Activities
 
     Public Shared Function GetDataTableSchemaOnly(CurrentConnectionString As String, isExtended As Boolean) As DataTable
 
-        Dim l_OleDbConnection As System.Data.OleDb.OleDbConnection
-        Dim l_OleDbCommand As System.Data.OleDb.OleDbCommand
-        Dim l_OleDbDataReader As System.Data.OleDb.OleDbDataReader
+        Dim l_OleDbConnection As System.Data.OleDb.OleDbConnection = Nothing
+        Dim l_OleDbCommand As System.Data.OleDb.OleDbCommand = Nothing
+        Dim l_OleDbDataReader As System.Data.OleDb.OleDbDataReader = Nothing
         Try
             l_OleDbConnection = New System.Data.OleDb.OleDbConnection
             l_OleDbCommand = New System.Data.OleDb.OleDbCommand
@@ -182,7 +182,9 @@ Partial Public Class Activities
         Catch ex As System.Exception
             Throw ex
         Finally
-
+            If l_OleDbDataReader IsNot Nothing Then l_OleDbDataReader.Close()
+            If l_OleDbCommand IsNot Nothing Then l_OleDbCommand.Dispose()
+            If l_OleDbConnection IsNot Nothing Then l_OleDbConnection.Dispose()
         End Try
 
     End Function
@@ -440,8 +442,10 @@ Partial Public Class Activities
                     ' whatever it sets replaces the assignment made just above.
                     Call SetContactsandAssociations(HostApplication, HostFramework, cActivityTemplate, cContactList)
 
-                    ' The unsaved template goes to the editor here, with no Update beforehand.
-                    If EditActivityExtened(HostApplication, HostFramework, EntityDataMode, cActivityTemplate, True, cEntityManagerExtended, cEntityManagerRelation, cEditStyle) Then
+                    ' The template is stored and read back as an Activity before the editor opens.
+                    cActivityTemplate.Update()
+                    cActivity = GetActivityByGuid(HostFramework, cActivityTemplate.ActivityId, FirstInstanceRestriction.FirstInstance, True)
+                    If EditActivityExtened(HostApplication, HostFramework, EntityDataMode, cActivity, True, cEntityManagerExtended, cEntityManagerRelation, cEditStyle) Then
                         Return cActivity
                     Else
                         Return Nothing
