@@ -38,7 +38,7 @@ Partial Public Class Activities
         ''' <param name="sType">(DATE, PRIORITY, TYPE, LOCATION, REGARDING)</param>
         Public Shared Function ChangeActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal sType As String) As System.Windows.Forms.DialogResult
             Try
-                Dim Dialog As New frmActivityChange(Nothing, HostFramework)
+                Using Dialog As New frmActivityChange(Nothing, HostFramework)
 
 
                 Dialog.SetPanelTitle("Change these " & mGrid.SelectedItems.Count.ToString() & " activities?")
@@ -76,11 +76,12 @@ Partial Public Class Activities
                             oACT = Activities.GetActivityListByGuid(HostFramework, CType(GridItem.GetRow().DataRow.Item("ACTIVITY ActivityId"), Guid), Act.Framework.Activities.FirstInstanceRestriction.All)
                         Catch ex As Exception
                             LogError.Write(ex, "ChangeActivities:cActivityList")
+                            oACT = Nothing
                         End Try
 
 
                         ' Rows whose id resolves to no activity are skipped.
-                        If oACT.Count = 0 Then Continue For
+                        If oACT Is Nothing OrElse oACT.Count = 0 Then Continue For
 
 
                         Dim LogTypeTo = New Date()
@@ -137,6 +138,7 @@ Partial Public Class Activities
                     Next
                     Return Dialog.DialogResult
                 End If
+                End Using
 
 
             Catch ex As Exception
@@ -345,7 +347,7 @@ Partial Public Class Activities
                     ' 31st plus one month lands on the last day of the shorter month, before the
                     ' day offset is added.
                     Dim LogTypeTo = mActivity.OccurTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
-                    Dim LogTypeToEnd = mActivity.OccurTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
+                    Dim LogTypeToEnd = mActivity.OccurEndTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
                     If LogTypeToEnd < LogTypeTo Then LogTypeToEnd = LogTypeTo
 
                     mActivity.OccurTime = LogTypeTo
@@ -382,7 +384,7 @@ Partial Public Class Activities
 
                 For Each mActivity As Act.Framework.Activities.Activity In ActivityList
                     Dim LogTypeTo = mActivity.OccurTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
-                    Dim LogTypeToEnd = mActivity.OccurTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
+                    Dim LogTypeToEnd = mActivity.OccurEndTime.AddYears(intYear).AddMonths(intMonth).AddDays(intDay).AddHours(intHour).AddMinutes(intMinute)
 
                     ' Only the weekday of the shifted start is tested. Saturday moves 2 days and
                     ' Sunday 1 day, both landing on Monday. The end moves by the same days, so the
@@ -562,6 +564,7 @@ Partial Public Class Activities
                     Dim newActivity As Act.Framework.Activities.Activity = Nothing
 
                     newActivity = DuplicateActivity(HostApplication, HostFramework, Activity, True)
+                    Return newActivity
 
                 End If
 

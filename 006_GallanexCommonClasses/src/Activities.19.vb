@@ -40,7 +40,7 @@ Partial Public Class Activities
 
             ' The dialog's defaults come from the first selected activity, but the chosen changes
             ' are applied to every selected row.
-            Dim frmChange As New frmActivityChange(HostApplication, HostFramework, objActivity(0))
+            Using frmChange As New frmActivityChange(HostApplication, HostFramework, objActivity(0))
 
             frmChange.SetPanelTitle("Change these " & mGrid.SelectedItems.Count().ToString & " activities?")
 
@@ -66,11 +66,12 @@ Partial Public Class Activities
 
                     Catch ex As Exception
                         LogError.Write(ex, "ChangeActivities:cActivityList")
+                        objActivity = Nothing
                     End Try
 
                     ' Rows whose activity is not found are skipped, and no event is raised for
                     ' them.
-                    If objActivity.Count = 0 Then
+                    If objActivity Is Nothing OrElse objActivity.Count = 0 Then
                         Continue For
                     End If
                     If frmChange.isDateChecked Then
@@ -112,6 +113,7 @@ Partial Public Class Activities
                 Next
                 Return frmChange.DialogResult
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
