@@ -87,7 +87,7 @@ Partial Public Class Activities
             ' across at most once per file.
             If System.IO.File.Exists(FileName) = False Then
 
-                If ProductName Is "Impact - Calendar" Then
+                If ProductName = "Impact - Calendar" Then
 
                     Dim strXmlFileName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V11\Calendar View Plus\ColorRules.xml"
 
@@ -115,7 +115,7 @@ Partial Public Class Activities
                     End If
                 End If
 
-                If ProductName Is "Impact - Tasks/Activities" Then
+                If ProductName = "Impact - Tasks/Activities" Then
 
                     Dim strXmlFileName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V11\Task List Plus\ColorRules.xml"
 

@@ -127,7 +127,7 @@ Partial Public Class Activities
         Try
             Dim NewRules As New Gallanex.Common.GridEx.Rules
             If Not File.Exists(FileName) Then
-                If ProductName Is "I-Calendar" Then
+                If ProductName = "I-Calendar" Then
                     ' No separator is added between GallanexSupportFolder and the subfolder name,
                     ' so that value must end with one.
                     Dim ICPFileName As String = GallanexEnumorators.GetPreferencePath & "\" & GallanexEnumorators.GallanexSupportFolder & "Calendar View Plus\ColorRules.xml"
@@ -146,7 +146,7 @@ Partial Public Class Activities
                         End If
                     End If
                 End If
-                If ProductName Is "I-Tasks/Activities" Then
+                If ProductName = "I-Tasks/Activities" Then
                     Dim ITPFileName As String = GallanexEnumorators.GetPreferencePath & "\" & GallanexEnumorators.GallanexSupportFolder & "Task List Plus\ColorRules.xml"
                     If File.Exists(ITPFileName) Then
                         NewRules.ReadXml(ITPFileName)
