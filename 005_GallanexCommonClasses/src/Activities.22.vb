@@ -33,15 +33,19 @@ Partial Public Class Activities
 
             'Build TABLE from Teams
             Dim iSortID As Integer = 1
+            For Each drSort As DataRow In tblRules.Tables(0).Rows
+                If Not IsDBNull(drSort("SortID")) AndAlso CInt(drSort("SortID")) >= iSortID Then iSortID = CInt(drSort("SortID")) + 1
+            Next
             For Each oTeam As Act.Framework.Teams.Team In HostFramework.Teams.Teams
 
                 bFound = False
                 For Each dr In tblRules.Tables(0).Rows
                     ' Existing rows are matched to teams by Key against the team ID as a string. A
-                    ' matched row keeps its stored Column2, isEnabled and SortID.
+                    ' matched row keeps its stored isEnabled and SortID and takes the current label.
                     If dr("Key") = oTeam.ID.ToString Then
                         'update data
                         dr("Key") = oTeam.ID
+                        dr("Column2") = oTeam.Name & " (" & oTeam.Roster.Length.ToString & ")"
                         dr.AcceptChanges()
                         bFound = True
                         Exit For
@@ -62,8 +66,7 @@ Partial Public Class Activities
                         drNew("isEnabled") = False
                     End If
                     drNew("Key") = oTeam.ID
-                    ' iSortID counts from 1 on every call and only over rows inserted in this
-                    ' call.
+                    ' iSortID continues after the highest SortID already stored.
                     drNew("SortID") = iSortID
                     tblRules.Tables("Rules").Rows.Add(drNew)
                     iSortID = iSortID + 1
@@ -248,7 +251,7 @@ Partial Public Class Activities
             SortCriteria(0) = New Act.Shared.Collections.SortCriteria(LastNameField, System.ComponentModel.ListSortDirection.Ascending)
             SortCriteria(1) = New Act.Shared.Collections.SortCriteria(FirstNameField, System.ComponentModel.ListSortDirection.Ascending)
 
-            Dim oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), CurrentContacts)
+            Using oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), CurrentContacts)
 
             ' The Activated handler adds the address, phone, email and category columns to the
             ' picker's grid.
@@ -265,6 +268,7 @@ Partial Public Class Activities
                 End If
 
             End With
+            End Using
 
             ' Cancelling the picker returns Nothing, so callers must check for it before using the
             ' list.
@@ -317,7 +321,7 @@ Partial Public Class Activities
             End If
 
 
-            Dim oform As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, CStr(4))
+            Using oform As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, CStr(4))
 
             With oform
 
@@ -327,6 +331,7 @@ Partial Public Class Activities
                     Return .SelectedGroups
                 End If
             End With
+            End Using
 
             ' Cancelling the group form returns Nothing rather than the activity's current groups.
             Return Nothing
@@ -376,12 +381,13 @@ Partial Public Class Activities
             End If
 
 
-            Dim oform As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, CStr(3))
+            Using oform As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, CStr(3))
             oform.SelectedCompanies = Companies
             oform.SelectedEntityType = Gallanex.Common.Views.frmSelectGroupCompany.EntityType.Company
             If oform.ShowDialog = DialogResult.OK Then
                 Return oform.SelectedCompanies
             End If
+            End Using
             ' Cancelling the company form returns Nothing rather than the activity's current
             ' companies.
             Return Nothing
@@ -399,6 +405,7 @@ Partial Public Class Activities
             ' Without a framework in CommonPlugin.ACTFM, the handler does nothing and the picker
             ' keeps its own columns.
             If CommonPlugin.ACTFM Is Nothing = False Then
+                RemoveHandler DirectCast(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
                 Dim oFramework As ActFramework = CommonPlugin.ACTFM
                 ' The grid is found by its control name and used late-bound as Object. Its
                 ' DataSource is cast to ContactList for each field added.
@@ -578,6 +585,8 @@ Partial Public Class Activities
                 Catch ex As Exception
                     LogError.Write(ex, "EditActivityExtened:oEntityDialog.ShowDialog")
 
+                Finally
+                    If oEntityDialog Is Nothing = False Then oEntityDialog.Dispose()
                 End Try
             End If
         Catch ex As Exception

@@ -160,6 +160,9 @@ Partial Public Class Activities
             Dim sRow As DataRow
 
             Dim SortID As Integer = 1
+            For Each row As DataRow In rules.Tables(0).Rows
+                If Not IsDBNull(row.Item("SortID")) AndAlso CInt(row.Item("SortID")) >= SortID Then SortID = CInt(row.Item("SortID")) + 1
+            Next
 
             For Each oTeam As Act.Framework.Teams.Team In HostFramework.Teams.Teams
 
@@ -168,6 +171,7 @@ Partial Public Class Activities
                 For Each row As DataRow In rules.Tables(0).Rows
                     If row.Item("Key") = oTeam.ID.ToString Then
                         row.Item("Key") = oTeam.ID
+                        row.Item(ACTTeamRosterColumnHeader) = oTeam.Name & " (" & oTeam.Roster.Length.ToString & ")"
                         row.AcceptChanges()
                         found = True
                         Exit For
@@ -199,9 +203,8 @@ Partial Public Class Activities
                 sRow = rules.Tables(0).Rows(I)
                 For Each oTeam As Act.Framework.Teams.Team In HostFramework.Teams.Teams
 
-                    ' A row is kept only while its stored label still equals "Name (count)". A
-                    ' team whose roster size changed no longer matches and loses its row, even
-                    ' though the ID match above found it.
+                    ' A row is kept only while its label equals "Name (count)"; rows matched by
+                    ' ID above have just taken the current label.
                     If sRow(ACTTeamRosterColumnHeader) = oTeam.Name & " (" & oTeam.Roster.Length.ToString & ")" Then
                         found = True
                         Exit For
@@ -370,7 +373,7 @@ Partial Public Class Activities
                     New SortCriteria(firstNameFD, System.ComponentModel.ListSortDirection.Ascending)}
             Dim contacts As ContactList = HostFramework.Contacts.GetContacts(sortOrder)
 
-            Dim oformPicker As New ContactPickerDialog(HostApplication, contacts, currentContacts)
+            Using oformPicker As New ContactPickerDialog(HostApplication, contacts, currentContacts)
 
             ' The handler adds the address, phone, email and category columns to the picker's
             ' list.
@@ -383,6 +386,7 @@ Partial Public Class Activities
             If oformPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Return oformPicker.SelectedContacts
             End If
+            End Using
 
             Return Nothing
         Catch ex As Exception
@@ -446,7 +450,7 @@ Partial Public Class Activities
             End If
 
 
-            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
+            Using dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
             dialog.SelectedGroups = currentGroups
 
             dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Groups
@@ -454,6 +458,7 @@ Partial Public Class Activities
             If dialog.ShowDialog() = DialogResult.OK Then
                 Return dialog.SelectedGroups
             End If
+            End Using
 
             Return Nothing
 
@@ -512,7 +517,7 @@ Partial Public Class Activities
             End If
 
 
-            Dim dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
+            Using dialog As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Activity")
             dialog.SelectedCompanies = currentCompanies
 
             dialog.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.Companies
@@ -520,6 +525,7 @@ Partial Public Class Activities
             If dialog.ShowDialog() = DialogResult.OK Then
                 Return dialog.SelectedCompanies
             End If
+            End Using
 
             Return Nothing
 
@@ -537,6 +543,7 @@ Partial Public Class Activities
 
         Try
             If CommonPlugin.ACTFM IsNot Nothing Then
+                RemoveHandler DirectCast(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
                 Dim HostFramework As ActFramework = CommonPlugin.ACTFM
                 ' The picker must hold a control named listFromGrid whose DataSource is a
                 ' ContactList. Otherwise the member access or cast throws and the exception
