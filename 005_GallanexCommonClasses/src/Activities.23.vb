@@ -143,7 +143,7 @@ Partial Public Class Activities
 
         ' With multiple edit forms on, the form is modeless and the result is not known yet, so
         ' False here does not mean cancel.
-        If mPreferencesDefault.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
+        If mPreferencesDefault IsNot Nothing AndAlso mPreferencesDefault.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
           Try
             oEntityDialog.Show(HostApplication)
             Return False
@@ -158,6 +158,8 @@ Partial Public Class Activities
             Return False
           Catch ex As Exception
             LogError.Write(ex, "EditActivityExtened:oEntityDialog.ShowDialog")
+          Finally
+            oEntityDialog?.Dispose()
           End Try
         End If
       End If

@@ -136,10 +136,9 @@ Partial Public Class Activities
             End Try
 
 
-            ' If building the preferences failed above, PreferenceImpact is Nothing. This call
-            ' then throws, the outer Catch logs it, and the method returns False without
-            ' showing a form.
-            If PreferenceImpact.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
+            ' If building the preferences failed above, PreferenceImpact is Nothing and the
+            ' form is shown modally.
+            If PreferenceImpact IsNot Nothing AndAlso PreferenceImpact.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
                 Try
                     ' The modeless form returns at once, so False here means "still open", not
                     ' "cancelled". Callers cannot read False as a cancel.
@@ -163,6 +162,8 @@ Partial Public Class Activities
 
                 Catch ex As Exception
                     Gallanex.Common.Utilities.LogError.Write(ex, "EditActivityExtened:oEntityDialog.ShowDialog")
+                Finally
+                    If oEntityDialog IsNot Nothing Then oEntityDialog.Dispose()
                 End Try
             End If
         Catch ex As Exception
