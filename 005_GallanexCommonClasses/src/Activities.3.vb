@@ -175,6 +175,9 @@ Partial Public Class Activities
             If cActivity.ActivitySeriesAppliedId <> Guid.Empty Then
                 If MessageBox.Show("Are you sure you want to delete this activity series?", "Activity Series", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.OK Then
                     HostFramework.Activities.DeleteActivitySeriesItems(cActivity, cAccessor)
+                    RaiseEvent EventAfterDelete(cActivity)
+                Else
+                    Return False
                 End If
             Else
                 ' This stays True for non-recurring activities, so the framework call below
@@ -185,6 +188,7 @@ Partial Public Class Activities
                     Dim fDeleteDialogue As New DeleteConfirmationDialogRecurring
                     ' Cancel returns before anything is deleted or the event is raised.
                     If fDeleteDialogue.ShowDialog = DialogResult.Cancel Then
+                        fDeleteDialogue.Dispose()
                         Return False
                     Else
                         ' For recurring activities the dialog decides between the whole series and
@@ -330,8 +334,10 @@ Partial Public Class Activities
         Return DialogResult.None
     End Function
     Public Shared Function ClearActivities(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal cActivities() As Activity) As DialogResult
+        Dim result As DialogResult = DialogResult.None
         Try
-            If HostApplication.UIActivityManager.ClearMultipleActivities(cActivities) = DialogResult.OK Then
+            result = HostApplication.UIActivityManager.ClearMultipleActivities(cActivities)
+            If result = DialogResult.OK Then
                 'act crm isn't informing us when the activity is deleted
                 For Each Activity As Activity In cActivities
                     ' The same removal check as in ClearActivity runs for each activity, and only
@@ -340,7 +346,7 @@ Partial Public Class Activities
                         RaiseEvent EventAfterDelete(Activity)
                     Else
                         If Activity.RecurSpec.Period <> RecurrencePeriod.None Then
-                            Dim cActivityDeleted As Activity = GetActivityByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.FirstFutureInstance, True)
+                            Dim cActivityDeleted As Activity = GetActivityByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.FirstInstance, True)
                             If cActivityDeleted Is Activity Then
                                 'do nothing
                             Else
@@ -354,9 +360,8 @@ Partial Public Class Activities
         Catch ex As Exception
             Return DialogResult.Abort
         End Try
-        ' Every path that does not throw ends here with None, so the result only tells callers
-        ' whether an exception occurred.
-        Return DialogResult.None
+        ' Every path that does not throw ends here with the result of the multi-clear dialog.
+        Return result
     End Function
 
     Public Shared Function UnClearActivity(ByRef HostApplication As Act.UI.ActApplication, ByVal cActivity As Activity) As DialogResult

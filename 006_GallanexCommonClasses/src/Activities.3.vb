@@ -535,9 +535,10 @@ Partial Public Class Activities
             End If
 
             ' An activity that came from an applied series is deleted for all occurrences with no
-            ' prompt. EventAfterDelete is not raised, and control reaches the final Return True.
+            ' prompt. EventAfterDelete is raised, and control reaches the final Return True.
             If cActivity.ActivitySeriesAppliedId <> Guid.Empty Then
                 HostFramework.Activities.DeleteActivity(cActivity, cAccessor, True)
+                RaiseEvent EventAfterDelete(cActivity)
             Else
                 Dim lAllOccurrences As Boolean = True
                 ' Recurring activities always get the recurring confirmation dialog, whatever
@@ -546,6 +547,7 @@ Partial Public Class Activities
                 If cActivity.RecurSpec.Period <> Period.Nonrecurring Then
                     Dim dlg As Act.UI.DeleteConfirmationDialogRecurring = New Act.UI.DeleteConfirmationDialogRecurring
                     If dlg.ShowDialog = DialogResult.Cancel Then
+                        dlg.Dispose()
                         Return False
                     End If
                     lAllOccurrences = dlg.AllOccurrences
@@ -744,12 +746,12 @@ Partial Public Class Activities
                     End If
                 Next
             End If
+            Return cResult
 
         Catch ex As Exception
             Return DialogResult.Abort
         End Try
-        ' The dialog's result is not passed back: this returns None after a normal run and Abort
-        ' on an exception.
+        ' The dialog's result is passed back after a normal run, and Abort on an exception.
         Return DialogResult.None
     End Function
 
