@@ -57,8 +57,8 @@ Partial Public Class Activities
             ' descriptor is given.
             oArrayList.Add(oActivityDateFilterCriteria)
 
-            ' A Nothing or empty array adds no type restriction, so every type passes. The
-            ' priority and owner checks below follow the same rule.
+            ' A Nothing array adds no type restriction, so every type passes; an empty one (none
+            ' enabled) gives no list, below. The priority and owner checks follow the same rule.
             If TypeGuids IsNot Nothing Then
                 If TypeGuids.Length > 0 Then
                     Dim oActivityTypeFilterCriteria As Act.Framework.Activities.ActivityInFilterCriteria = New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.TypeGuid), TypeGuids)
@@ -78,7 +78,7 @@ Partial Public Class Activities
                 End If
             End If
 
-            If bShowPrivate = True Then
+            If bShowPrivate = False Then
                 Dim oIsPrivateFilterCriteria As Act.Framework.Activities.ActivityComparisonFilterCriteria
                 oIsPrivateFilterCriteria = New Act.Framework.Activities.ActivityComparisonFilterCriteria(oIsPrivateFieldDescriptor, CType(3, Act.Framework.ComparisonFilterCriteria.Operation), "0")
                 oArrayList.Add(oIsPrivateFilterCriteria)
@@ -110,10 +110,10 @@ Partial Public Class Activities
             ' IActivityFilterCriteria().
             oArrayList.CopyTo(oActivityFilterCriteria)
 
-            If TypeGuids.Length = 0 Or PriorityGuids.Length = 0 Or TypeGuids.Length = 0 Then
+            If (TypeGuids IsNot Nothing AndAlso TypeGuids.Length = 0) Or (PriorityGuids IsNot Nothing AndAlso PriorityGuids.Length = 0) Or (UserGuids IsNot Nothing AndAlso UserGuids.Length = 0) Then
                 Return Nothing
             Else
-                GetActivityList = HostFramework.Activities.GetTaskListItems(oActivitySortCriteria, oActivityFilterCriteria, StartDate.ToString, EndDate.ToString, Act.Framework.Activities.FirstInstanceRestriction.HonourOutOfRangeOccurances, False)
+                GetActivityList = HostFramework.Activities.GetTaskListItems(oActivitySortCriteria, oActivityFilterCriteria, StartDate.ToString, EndDate.ToString, iFirstOccuranceRestriction, False)
             End If
 
         Catch ex As Exception
