@@ -239,7 +239,7 @@ Partial Public Class Activities
                     Row.Item("ORGANIZER") = cActivity.Organizer
                     Row.Item("IS_PRIVATE") = cActivity.IsPrivate
                     Row.Item("RECORD_CREATOR") = cActivity.ScheduledBy
-                    Row.Item("START_DATE_TIME") = cActivity.OccurEndTime
+                    Row.Item("START_DATE_TIME") = cActivity.OccurTime
                     cDataTable.Rows.Add(Row)
 
                 Next

@@ -230,7 +230,7 @@ Partial Public Class Activities
                     oaleRow.Item("ORGANIZER") = oActivity.Organizer
                     oaleRow.Item("IS_PRIVATE") = oActivity.IsPrivate
                     oaleRow.Item("RECORD_CREATOR") = oActivity.ScheduledBy
-                    oaleRow.Item("START_DATE_TIME") = oActivity.OccurEndTime
+                    oaleRow.Item("START_DATE_TIME") = oActivity.OccurTime
 
                     aleBlave.Rows.Add(oaleRow)
                 Next
