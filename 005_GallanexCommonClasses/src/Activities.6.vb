@@ -47,7 +47,7 @@ Partial Public Class Activities
                         EndDate = DateTime.Today.Subtract(New TimeSpan(1))
                     Case "Past"
                         StartDate = DateTime.Parse(MinDateTime)
-                        EndDate = DateTime.Today.AddDays(-1)
+                        EndDate = DateTime.Today.Subtract(New TimeSpan(1))
                     Case "Future"
                         StartDate = DateTime.Today.AddDays(1)
                         EndDate = DateTime.Parse(MaxDateTime)
@@ -97,8 +97,8 @@ Partial Public Class Activities
                         EndDate = EndDate.AddDays(7)
 
                     Case "Next Month"
-                        StartDate = CDate(Month(DateAdd("m", 1, Today())) & "/01/" & Year(DateAdd("m", 1, Today())))
-                        EndDate = Date.Parse(Month(DateAdd("m", 2, Today())) & "/01/" & Year(DateAdd("m", 2, Today()))).Subtract(New TimeSpan(1))
+                        StartDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(1)
+                        EndDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
 
                     ' Without explicit dates, "Custom..." behaves like "All Dates".
                     Case "Custom..."

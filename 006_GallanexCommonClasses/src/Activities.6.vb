@@ -71,7 +71,7 @@ Partial Public Class Activities
                         EndDate = Date.Today.Subtract(New TimeSpan(1))
                     Case "Past"
                         StartDate = Date.Parse(dMinSmallDateTimeString)
-                        EndDate = Date.Today.AddDays(-1)
+                        EndDate = Date.Today.Subtract(New TimeSpan(1))
                     Case "Future"
                         StartDate = Date.Today.AddDays(1)
                         EndDate = Date.Parse(dMaxSmallDateTimeString)
@@ -121,11 +121,10 @@ Partial Public Class Activities
                         StartDate = StartDate.AddDays(7)
                         EndDate = EndDate.AddDays(7)
                     Case "Next Month"
-                        ' Both bounds are built as month/01/year strings and parsed in the
-                        ' current culture. The end is one tick before the first of the month
-                        ' after next.
-                        StartDate = CDate(Month(DateAdd("m", 1, Today)) & "/01/" & Year(DateAdd("m", 1, Today)))
-                        EndDate = Date.Parse(Month(DateAdd("m", 2, Today)) & "/01/" & Year(DateAdd("m", 2, Today))).Subtract(New TimeSpan(1))
+                        ' The start is the first of next month. The end is one tick before the
+                        ' first of the month after next.
+                        StartDate = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1)
+                        EndDate = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
                     Case "Custom..."
                         ' Custom... with empty dates falls back to the full supported range,
                         ' the same as All Dates.
