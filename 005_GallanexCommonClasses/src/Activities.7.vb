@@ -64,13 +64,13 @@ Partial Public Class Activities
 
                             Dim colsort As New ArrayList
                             Dim thistorydescriptor As HistoryFieldDescriptor = Histories.GetHistoryFieldDescriptorByANY("CREATE_DATE", HostFramework)
-                            Dim htsc As New HistorySortCriteria(thistorydescriptor, ListSortDirection.Ascending)
+                            Dim htsc As New HistorySortCriteria(thistorydescriptor, ListSortDirection.Descending)
                             colsort.Add(htsc)
                             colsort.CopyTo(sorthist)
 
 
-                            ' Histories come back ascending by CREATE_DATE, so the three kept
-                            ' are the earliest created.
+                            ' Histories come back descending by CREATE_DATE, so the three kept
+                            ' are the latest created.
                             For Each _History In CType(HostFramework.Histories.GetHistories(sorthist, cContact), Global.System.Collections.IEnumerable)
                                 _DataString = _DataString + IIf(_DataString = String.Empty, "", ",") + _History.Regarding
                                 _HistoryCounter += 1

@@ -50,7 +50,7 @@ Partial Public Class Activities
 
                             HistoryFieldDescriptor1 = Histories.GetHistoryFieldDescriptorByANY("CREATE_DATE", HostFramework)
 
-                            Dim Sort1 As New Act.Framework.Histories.HistorySortCriteria(HistoryFieldDescriptor1, ListSortDirection.Ascending)
+                            Dim Sort1 As New Act.Framework.Histories.HistorySortCriteria(HistoryFieldDescriptor1, ListSortDirection.Descending)
 
                             ListOfSorts.Add(Sort1)
 
@@ -58,7 +58,7 @@ Partial Public Class Activities
                             ' entries than Sort can take, so both must grow together.
                             ListOfSorts.CopyTo(Sort)
 
-                            ' Only the three earliest histories by create date are joined.
+                            ' Only the three latest histories by create date are joined.
                             For Each Historyx As Act.Framework.Histories.History In HostFramework.Histories.GetHistories(Sort, cContact)
 
                                 Val += IIf(Val = String.Empty, "", ",") & Historyx.Regarding
