@@ -232,6 +232,7 @@ Partial Public Class Activities
             ' columns were set, and contact fields and the banner are still attempted. Failures
             ' after this point are rethrown to the caller.
             LogError.Write(ex, "PopulateActivityRowSchedule:PopulateDataRowFromActivity")
+            cRowSchedule.EndEdit()
         End Try
         Try
             If lPullContactFields Then

@@ -327,6 +327,7 @@ Partial Public Class Activities
       PopulateDataRowFromActivity(HostFramework, cRowSchedule, cActivity, sDividerCharacter, sContactsDisplayType, sContactsDisplayOrder, RTFBox, HourFormat)
     Catch ex As Exception
       Gallanex.Common.Utilities.LogError.Write(ex, "PopulateActivityRowSchedule:PopulateDataRowFromActivity")
+      cRowSchedule.EndEdit()
     End Try
 
     Try
