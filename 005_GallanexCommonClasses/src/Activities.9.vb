@@ -93,11 +93,10 @@ Partial Public Class Activities
 
                             '	may need to reset number to nothing
                             Try
-                                ' Late-bound comparison: Nothing also equals String.Empty
-                                ' here, so missing values become DBNull too. A value that
-                                ' cannot be compared with a string throws, and the Catch below
-                                ' blanks that cell instead of failing the row.
-                                If oValue = String.Empty Then
+                                ' Nothing and an empty string both become DBNull, so missing
+                                ' values are blank. Other values, including numbers and
+                                ' dates, are written as they are.
+                                If oValue Is Nothing OrElse (TypeOf oValue Is String AndAlso CStr(oValue) = String.Empty) Then
                                     cContactRow(c.DataMember) = DBNull.Value
                                 Else
                                     cContactRow(c.DataMember) = oValue

@@ -97,10 +97,9 @@ Partial Public Class Activities
                     sValue = DirectCast(cDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cContact)
 
                     Try
-                        ' sValue is an Object, so this is a late-bound comparison. Nothing
-                        ' counts as equal to an empty string, so both null and empty values
-                        ' are stored as DBNull.
-                        If sValue = String.Empty Then
+                        ' Nothing and an empty string are both stored as DBNull. Other
+                        ' values, including numbers and dates, are stored as they are.
+                        If sValue Is Nothing OrElse (TypeOf sValue Is String AndAlso CStr(sValue) = String.Empty) Then
                             cContactRow.Item(cColumn.DataMember) = System.DBNull.Value
 
                         Else
@@ -108,10 +107,9 @@ Partial Public Class Activities
                         End If
 
                     Catch ex As Exception
-                        ' Any value whose comparison or assignment throws is stored as DBNull
-                        ' instead. This covers a column missing from the row, a type the
-                        ' column rejects, and a non-string value that can't be compared with
-                        ' an empty string. One bad field never aborts the row.
+                        ' Any value whose assignment throws is stored as DBNull instead. This
+                        ' covers a column missing from the row and a type the column rejects.
+                        ' One bad field never aborts the row.
                         cContactRow.Item(cColumn.DataMember) = System.DBNull.Value
                     End Try
 
