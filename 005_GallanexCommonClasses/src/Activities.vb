@@ -33,7 +33,7 @@ Partial Public Class Activities
             ' example, ab'c becomes ab''c.
             Dim ExURL As String = "SELECT * FROM ACTIVITY where ExternalID =" + "'" + Replace(ExternalID, "'", "''") + "'"
             Dim ds As DataSet = Gallanex.Common.Data.SQL.getSQLDataSet(HostFramework, GallanexEnumorators.EntityDataMode.Sql, ExURL)
-            If ds IsNot Nothing Then
+            If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 Dim ActivityGuids(0) As Guid
                 Dim mGUid As Guid
                 ' The first column of the first returned row is parsed as the activity GUID. The
@@ -96,11 +96,10 @@ Partial Public Class Activities
                 ' Every contact in the database is loaded here to find the unlinked ones.
                 Dim AllContacts As Act.Framework.Contacts.ContactList = HostFramework.Contacts.GetContacts(Nothing)
 
-                ' The reverse array gets AllContacts.Count - ContactGuids.Length + 2 slots, since
-                ' the declared number is the upper bound. For example, 10 contacts and 3 linked
-                ' IDs give upper bound 8, so 9 slots. Slots left unfilled keep their default value
-                ' and are passed to the lookup with the rest.
-                Dim ContactGuidsRev(AllContacts.Count - (ContactGuids.Length) + 1) As Guid
+                ' The reverse array gets AllContacts.Count + 1 slots, since the declared number is
+                ' the upper bound, so every unlinked contact fits. Slots left unfilled keep their
+                ' default value and are passed to the lookup with the rest.
+                Dim ContactGuidsRev(AllContacts.Count) As Guid
                 Dim i2 As Integer = 0
 
                 For Each currentContact As Act.Framework.Contacts.Contact In AllContacts
@@ -507,7 +506,7 @@ Partial Public Class Activities
 
         Dim con As OleDbConnection = New OleDbConnection()
         Dim cmd As OleDbCommand = New OleDbCommand()
-        Dim dr As OleDbDataReader
+        Dim dr As OleDbDataReader = Nothing
 
         Dim dt As DataTable
 
@@ -573,6 +572,10 @@ Partial Public Class Activities
 
             Throw ex
         Finally
+
+            If dr IsNot Nothing Then dr.Close()
+            cmd.Dispose()
+            con.Dispose()
 
         End Try
 

@@ -319,7 +319,7 @@ rawSql, "(?im)^\s*GO\s*$")
             ' becomes 'O''Neil'.
             Dim sQuery As String = "SELECT * FROM ACTIVITY where ExternalID ='" & Replace(ExternalID, "'", "''") & "'"
             Dim QueryDataResult As System.Data.DataSet = SQL.getSQLDataSet(HostFramework, EntityDataMode.DataSetMode, sQuery)
-            If Not QueryDataResult Is Nothing Then
+            If Not QueryDataResult Is Nothing AndAlso QueryDataResult.Tables.Count > 0 AndAlso QueryDataResult.Tables(0).Rows.Count > 0 Then
                 Dim uid As New Guid(QueryDataResult.Tables(0).Rows(0).Item(0).ToString)
                 Dim guids(0) As System.Guid
                 guids(0) = uid
@@ -361,9 +361,9 @@ rawSql, "(?im)^\s*GO\s*$")
 
                 'Get All Contacts
                 Dim cAllContracts As Act.Framework.Contacts.ContactList = HostFramework.Contacts.GetContacts(Nothing)
-                ' Upper bound is Count - Length + 1. With 100 contacts and 3 collected keys it
-                ' is 98, giving 99 slots. Slots left unfilled stay Guid.Empty.
-                Dim pcontactInverseIds(cAllContracts.Count - (pcontactIds.Length - 1)) As Guid
+                ' Upper bound is Count, giving Count + 1 slots, so every unmatched contact fits.
+                ' Slots left unfilled stay Guid.Empty.
+                Dim pcontactInverseIds(cAllContracts.Count) As Guid
                 Dim pPosInverse As Integer = 0
                 For Each pcontact As Act.Framework.Contacts.Contact In cAllContracts
                     Dim pLookupFound As Boolean = False
@@ -381,9 +381,6 @@ rawSql, "(?im)^\s*GO\s*$")
                     If pLookupFound = False Then
                         Try
 
-                            ' Unmatched contacts beyond the last slot raise
-                            ' IndexOutOfRangeException. It is caught below and those contacts
-                            ' are left out.
                             pcontactInverseIds(pPosInverse) = pcontact.ID
                             pPosInverse += 1
                         Catch ex As Exception
