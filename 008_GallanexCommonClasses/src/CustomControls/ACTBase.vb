@@ -70,6 +70,9 @@ Public Class ACTBase
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = Value
             If Not Value Is Nothing Then
                 ' Remove before add, so assigning the same source twice still leaves only one
