@@ -66,7 +66,7 @@ Public Class AttachedToDropDown
       _HostFramework = value
       Try
         If HostFramework IsNot Nothing Then
-          ' Runs only once a framework is assigned. Any failure from here on is swallowed, so the
+          ' Runs only once a framework is assigned. Any failure from here on is logged, so the
           ' entity texts and field descriptors keep their earlier values.
           PreferencesNetwork = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\" & "Gallanex Impact V11\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString(), HostFramework.CurrentDatabase)
 
@@ -104,6 +104,7 @@ Public Class AttachedToDropDown
           End Select
         End If
       Catch ex As Exception
+        LogError.Write(ex, "AttachedTo:HostFramework")
       End Try
     End Set
   End Property
@@ -218,6 +219,7 @@ Public Class AttachedToDropDown
       Return _EntityBindingSource
     End Get
     Set(value As BindingSource)
+      If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
       _EntityBindingSource = value
 
       ' The handler is removed before it is added, so assigning the same source twice does not
@@ -334,18 +336,20 @@ Public Class AttachedToDropDown
 
   Public AttachedContacts As Boolean = True
 
+  Private _Refreshing As Boolean = False
+
 #End Region
 
 #Region "Methods"
 
   ''' <summary>
-  ''' In attached contacts mode, any text change replaces the current record's contacts with the
+  ''' In attached contacts mode, any text change outside RefreshUI replaces the current record's contacts with the
   ''' selected item alone. Exceptions are passed on to whoever changed the text.
   ''' </summary>
   Private Sub Me_Changed() Handles MyBase.TextChanged
     Try
 
-      If AttachedContacts Then
+      If AttachedContacts AndAlso Not _Refreshing Then
         If TypeOf EntityBindingSource.Current Is CustomSubEntityGallanex Then
           CType((EntityBindingSource.Current), CustomSubEntityGallanex).SetContacts(HostFramework.Contacts.GetContactAsContactList(CType(SelectedItem, Act.Framework.Contacts.Contact)))
         End If
@@ -365,14 +369,19 @@ Public Class AttachedToDropDown
       End If
 
       ' Attached contacts mode fills the list from the current opportunity, then selects the first
-      ' contact already attached to the record. Changing the selection can raise TextChanged and
-      ' so run Me_Changed.
+      ' contact already attached to the record. Changing the selection here does not let
+      ' Me_Changed rewrite the record's contacts.
       If AttachedContacts Then
         If TypeOf EntityBindingSource.Current Is CustomSubEntityGallanex Then
           PopulateDropDown()
           If CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetContacts Is Nothing = False Then
             If CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetContacts.Count > 0 Then
-              Me.SelectedItem = CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetContacts()(0)
+              _Refreshing = True
+              Try
+                Me.SelectedItem = CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetContacts()(0)
+              Finally
+                _Refreshing = False
+              End Try
             End If
           End If
         End If
@@ -426,9 +435,8 @@ Public Class AttachedToDropDown
                         Dim _TextValue As String = String.Empty
                         For Each iGroup As Group In CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetGroups(sorts2)
                           ' The IIf keeps a separator off the front. For example, groups A then B
-                          ' give "A, B". A field value of Nothing makes ToString throw, which
-                          ' blanks the text through the outer Catch.
-                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + CType(ACTGroupFieldDescriptor, MutableEntityFieldDescriptor).GetValue(iGroup).ToString
+                          ' give "A, B". A field value of Nothing adds an empty value.
+                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + Convert.ToString(CType(ACTGroupFieldDescriptor, MutableEntityFieldDescriptor).GetValue(iGroup))
                         Next
                         Me.Text = _TextValue
                       Else
@@ -466,7 +474,7 @@ Public Class AttachedToDropDown
                       If CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetCompanies(sorts3) IsNot Nothing Then
                         Dim _TextValue As String = String.Empty
                         For Each mget1 As Act.Framework.Companies.Company In CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetCompanies(sorts3)
-                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + CType(ACTCompanyFieldDescriptor, MutableEntityFieldDescriptor).GetValue(mget1).ToString
+                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + Convert.ToString(CType(ACTCompanyFieldDescriptor, MutableEntityFieldDescriptor).GetValue(mget1))
                         Next
                         Me.Text = _TextValue
                       Else
@@ -502,7 +510,7 @@ Public Class AttachedToDropDown
                       If CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetOpportunities(sorts8) IsNot Nothing Then
                         Dim _TextValue As String = String.Empty
                         For Each o As Act.Framework.Opportunities.Opportunity In CType((EntityBindingSource.Current), CustomSubEntityGallanex).GetOpportunities(sorts8)
-                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + ACTOpportunityFieldDescriptor.GetValue(o).ToString
+                          _TextValue += IIf(_TextValue = String.Empty, "", ", ") + Convert.ToString(ACTOpportunityFieldDescriptor.GetValue(o))
                         Next
                         Me.Text = _TextValue
                       Else
@@ -592,8 +600,8 @@ Public Class AttachedToDropDown
     RefreshUI(sender)
   End Sub
   ''' <summary>
-  ''' When AllowUpdate is on, the typed Text is written into the chosen field of every attached
-  ''' contact, but only for the Contact table. Group, Company and Opportunity do nothing. e.Cancel
+  ''' When AllowUpdate is on, the typed Text is written into the chosen field of the attached
+  ''' contact when there is exactly one, and only for the Contact table. Group, Company and Opportunity do nothing. e.Cancel
   ''' is never set, so focus always moves on.
   ''' </summary>
   Private Sub AttachedTo_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
@@ -609,14 +617,15 @@ Public Class AttachedToDropDown
                 If ACTContactFieldDescriptor IsNot Nothing Then
                   If CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts Is Nothing = False Then
                     Dim iContacts As Act.Framework.Contacts.ContactList = Gallanex.Common.Classes.CustomSubEntity.ContactsListAttachedREOrder(HostFramework, CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts, False, ACTTableDisplay, ACTTableOrder)
+                    If iContacts.Count = 1 Then
                     For Each mget1 As Act.Framework.Contacts.Contact In iContacts
 
                       ACTContactFieldDescriptor.SetValue(mget1, Text)
-                      ' Each contact is saved and the loaded views are refreshed once per contact.
-                      ' With N attached contacts there are N saves and N refreshes.
+                      ' The contact is saved and the loaded views are refreshed.
                       mget1.Update()
                       HostApplication.RefreshLoadedViews()
                     Next
+                    End If
 
                   End If
                 Else

@@ -47,14 +47,13 @@ Namespace CustomControls
             End Set
         End Property
         ''' <summary>
-        ''' Runs on every text change, including changes made by RefreshUI. It only acts in
-        ''' AttachedContacts mode, and it replaces the record's contacts with a list built from the
-        ''' selected item alone.
+        ''' Runs on every text change. Outside RefreshUI it only acts in AttachedContacts mode,
+        ''' and it replaces the record's contacts with a list built from the selected item alone.
         ''' </summary>
         Private Sub Me_Changed() Handles Me.TextChanged
             Try
 
-                If AttachedContacts Then
+                If AttachedContacts AndAlso Not _Refreshing Then
 
                     If TypeOf EntityBindingSource.Current Is CustomSubEntityGallanex Then
 
@@ -105,8 +104,8 @@ Namespace CustomControls
             End Get
             Set(ByVal Value As ActFramework)
                 _HostFramework = Value
-                ' A failure anywhere in this block leaves the descriptors as they were. RefreshUI
-                ' treats a Nothing descriptor as empty text.
+                ' A failure anywhere in this block is logged and leaves the descriptors as they
+                ' were. RefreshUI treats a Nothing descriptor as empty text.
                 Try
                     If HostFramework IsNot Nothing Then
                         ' Field descriptors are resolved only in this setter. ACTTable and
@@ -176,7 +175,7 @@ Namespace CustomControls
                     End If
 
                 Catch ax As Exception
-
+                    LogError.Write(ax, "AttachedTo:HostFramework")
                 End Try
             End Set
         End Property
@@ -285,6 +284,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = Value
                 If Not Value Is Nothing Then
                     ' Removing before adding keeps a repeated assignment of the same source from
@@ -351,8 +351,8 @@ Namespace CustomControls
                 End If
 
                 ' In this mode the list is filled first and then the first linked contact is
-                ' selected. When that contact is among the items, Text changes and Me_Changed
-                ' passes it to SetContacts.
+                ' selected. Selecting it here does not let Me_Changed rewrite the record's
+                ' contacts.
                 If AttachedContacts Then
                     If TypeOf EntityBindingSource.Current Is CustomSubEntityGallanex Then
 
@@ -364,7 +364,12 @@ Namespace CustomControls
                             ' in Text in this mode.
                             If CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts.Count > 0 Then
 
-                                SelectedItem = (CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts()(0))
+                                _Refreshing = True
+                                Try
+                                    SelectedItem = (CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts()(0))
+                                Finally
+                                    _Refreshing = False
+                                End Try
 
                             End If
                         End If
@@ -423,7 +428,7 @@ Namespace CustomControls
                                                     For Each groupItem As Act.Framework.Groups.Group In CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetGroups(criteria)
                                                         ' Values are joined with ", ", so groups whose field
                                                         ' holds "North" and "West" give "North, West".
-                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + CType(ACTGroupFieldDescriptor, MutableEntityFieldDescriptor).GetValue(groupItem).ToString
+                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + Convert.ToString(CType(ACTGroupFieldDescriptor, MutableEntityFieldDescriptor).GetValue(groupItem))
                                                     Next
 
                                                     Text = strvalue
@@ -466,7 +471,7 @@ Namespace CustomControls
 
                                                     Dim strvalue As String = String.Empty
                                                     For Each groupItem As Act.Framework.Companies.Company In CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetCompanies(criteria)
-                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + CType(ACTCompanyFieldDescriptor, MutableEntityFieldDescriptor).GetValue(groupItem).ToString
+                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + Convert.ToString(CType(ACTCompanyFieldDescriptor, MutableEntityFieldDescriptor).GetValue(groupItem))
                                                     Next
                                                     Text = strvalue
                                                 Else
@@ -506,7 +511,7 @@ Namespace CustomControls
 
                                                     Dim strvalue As String = String.Empty
                                                     For Each groupItem As Act.Framework.Opportunities.Opportunity In CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetOpportunities(criteria)
-                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + ACTOpportunityFieldDescriptor.GetValue(groupItem).ToString
+                                                        strvalue = strvalue + IIf(strvalue = String.Empty, "", ", ") + Convert.ToString(ACTOpportunityFieldDescriptor.GetValue(groupItem))
 
                                                     Next
                                                     Text = strvalue
@@ -612,8 +617,8 @@ Namespace CustomControls
 
         ''' <summary>
         ''' e.Cancel is never set, so validation never keeps focus in the control. Nothing is
-        ''' written unless AllowUpdate is True, and only the Contact table writes; the other tables
-        ''' fall through.
+        ''' written unless AllowUpdate is True, and only the Contact table writes, to the one linked
+        ''' contact; the other tables fall through.
         ''' </summary>
         Private Sub AttachedTo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Validating
             Try
@@ -634,16 +639,15 @@ Namespace CustomControls
                                     If CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts() IsNot Nothing Then
 
                                         Dim CL As Act.Framework.Contacts.ContactList = CustomSubEntity.ContactsListAttachedREOrder(HostFramework, CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts(), False, ACTTableDisplay, ACTTableOrder)
+                                        If CL.Count = 1 Then
                                         For Each contactItem As Act.Framework.Contacts.Contact In CL
-                                            ' The whole Text goes into every linked contact. A
-                                            ' control showing "A, B" therefore stores "A, B" in
-                                            ' each contact's field.
+                                            ' Text goes into the one linked contact; with several,
+                                            ' Text joins their values and is written to none.
                                             CType(ACTContactFieldDescriptor, MutableEntityFieldDescriptor).SetValue(contactItem, Text)
                                             contactItem.Update()
-                                            ' Loaded views are refreshed once per contact, after
-                                            ' that contact's Update.
                                             HostApplication.RefreshLoadedViews()
                                         Next
+                                        End If
 
                                     End If
                                 End If
@@ -834,6 +838,7 @@ Namespace CustomControls
         ''' control.
         ''' </summary>
         Public AttachedContacts As Boolean = True
+        Private _Refreshing As Boolean = False
 
         <Browsable(False)> _
         Public ReadOnly Property ACTPropertyName() As String
