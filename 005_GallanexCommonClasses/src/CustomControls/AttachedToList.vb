@@ -228,6 +228,7 @@ Public Class AttachedToList
             Return _EntityBindingSource
         End Get
         Set(value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             Try
                 If Not Me.DesignMode Then
@@ -862,6 +863,7 @@ Public Class AttachedToList
                         For Each oContact As Act.Framework.Contacts.Contact In oFormPicker.SelectedContacts
                             HostApplication.ApplicationState.CurrentOpportunity.UpdateContacts(New Guid() {oContact.ID}, Nothing)
                         Next
+                        oFormPicker.Dispose()
                         RefreshOpp()
                     Case UiTPCompanies.Name
                         Dim oCompanyList As CompanyList
@@ -1264,17 +1266,21 @@ Public Class AttachedToList
                 If AttachedToOpp = True Then
                     ' In opportunity mode, the mailto link carries the opportunity name as its
                     ' subject.
-                    sLinkText = "mailto:" + sLinkText + "?Subject=" + HostApplication.ApplicationState.CurrentOpportunity.Name
+                    sLinkText = "mailto:" + sLinkText + "?Subject=" + System.Uri.EscapeDataString(If(HostApplication.ApplicationState.CurrentOpportunity.Name, String.Empty))
                     System.Diagnostics.Process.Start(sLinkText)
                 Else
                     If ACTEnvironment.CanEmail = True Then                                                                  'If email is available use the ACT send email capability
                         Dim oact As CustomSubEntityGallanex = Nothing
                         Dim bcontact As Boolean = True
                         Dim tocontact As Contact = Nothing
-                        ' The recipient is taken from the current row of GridEX_Contacts, which
-                        ' must hold a Contact.
-                        tocontact = Contacts.GetContactByGuid(HostFramework, CType(GridEX_Contacts.GetRow(GridEX_Contacts.Row).DataRow, Contact).ID)
-                        HostApplication.UIEmailManager.CreateEmailForContactList(HostFramework.Contacts.GetContactAsContactList(tocontact))
+                        ' The recipient is the Contact on the clicked row; rows of other types
+                        ' open a mailto link instead.
+                        If TypeOf sender.GetRow(sender.row).datarow Is Contact Then
+                            tocontact = Contacts.GetContactByGuid(HostFramework, CType(sender.GetRow(sender.row).datarow, Contact).ID)
+                            HostApplication.UIEmailManager.CreateEmailForContactList(HostFramework.Contacts.GetContactAsContactList(tocontact))
+                        Else
+                            System.Diagnostics.Process.Start("mailto:" + sLinkText)
+                        End If
                     Else
                         sLinkText = "mailto:" + sLinkText
                         System.Diagnostics.Process.Start(sLinkText)
@@ -1674,56 +1680,56 @@ Public Class AttachedToList
             ' skips loading.
             If System.IO.File.Exists(LayoutFileNameandPath_Contacts) = True Then
                 Try
-                    Dim fs1 As System.IO.FileStream
-                    fs1 = New System.IO.FileStream(LayoutFileNameandPath_Contacts, IO.FileMode.Open)
-                    GridEX_Contacts.LoadLayoutFile(fs1)
-                    fs1.Close()
+                    Using fs1 As New System.IO.FileStream(LayoutFileNameandPath_Contacts, IO.FileMode.Open)
+                        GridEX_Contacts.LoadLayoutFile(fs1)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.Contacts")
                 End Try
             End If
             If System.IO.File.Exists(LayoutFileNameandPath_Companies) = True Then
                 Try
-                    Dim fs As System.IO.FileStream
-                    fs = New System.IO.FileStream(LayoutFileNameandPath_Companies, IO.FileMode.Open)
-                    GridEX_Companies.LoadLayoutFile(fs)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(LayoutFileNameandPath_Companies, IO.FileMode.Open)
+                        GridEX_Companies.LoadLayoutFile(fs)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.Companies")
                 End Try
             End If
             If System.IO.File.Exists(LayoutFileNameandPath_Groups) = True Then
                 Try
-                    Dim fs As System.IO.FileStream
-                    fs = New System.IO.FileStream(LayoutFileNameandPath_Groups, IO.FileMode.Open)
-                    GridEX_Groups.LoadLayoutFile(fs)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(LayoutFileNameandPath_Groups, IO.FileMode.Open)
+                        GridEX_Groups.LoadLayoutFile(fs)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.Groups")
                 End Try
             End If
             If System.IO.File.Exists(LayoutFileNameandPath_Opportunities) = True Then
                 Try
-                    Dim fs As System.IO.FileStream
-                    fs = New System.IO.FileStream(LayoutFileNameandPath_Opportunities, IO.FileMode.Open)
-                    GridEX_opps.LoadLayoutFile(fs)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(LayoutFileNameandPath_Opportunities, IO.FileMode.Open)
+                        GridEX_opps.LoadLayoutFile(fs)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.Opportunities")
                 End Try
             End If
             If System.IO.File.Exists(LayoutFileNameandPath_Users) = True Then
                 Try
-                    Dim fs As System.IO.FileStream
-                    fs = New System.IO.FileStream(LayoutFileNameandPath_Users, IO.FileMode.Open)
-                    GridEX_Users.LoadLayoutFile(fs)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(LayoutFileNameandPath_Users, IO.FileMode.Open)
+                        GridEX_Users.LoadLayoutFile(fs)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.Users")
                 End Try
             End If
             If System.IO.File.Exists(LayoutFileNameandPath_UsersContacts) = True Then
                 Try
-                    Dim fs As System.IO.FileStream
-                    fs = New System.IO.FileStream(LayoutFileNameandPath_UsersContacts, IO.FileMode.Open)
-                    GridEX_UsersContacts.LoadLayoutFile(fs)
-                    fs.Close()
+                    Using fs As New System.IO.FileStream(LayoutFileNameandPath_UsersContacts, IO.FileMode.Open)
+                        GridEX_UsersContacts.LoadLayoutFile(fs)
+                    End Using
                 Catch ex As Exception
+                    LogError.Write(ex, "LoadLayouFiles.UsersContacts")
                 End Try
             End If
             GridExFunctions.GridExSetDefaultStyle(GridEX_Contacts)
