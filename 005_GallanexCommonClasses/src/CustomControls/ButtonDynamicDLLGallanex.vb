@@ -27,7 +27,7 @@ Namespace CustomControls
         Browsable(True),
          Description("The name of the DLL to load. The DLL can be in the Plugins folder. Example 'mydll.dll'" & vbCr &
             "TECH NOTE: reqwuires a reference to Gallanex.Common.Classes.DLL"),
-       TypeConverterAttribute(GetType(System.Windows.Forms.Design.FileNameEditor))>
+       Editor(GetType(System.Windows.Forms.Design.FileNameEditor), GetType(UITypeEditor))>
         Public Property DllFileName As String
             Get
                 Return _DllFileName
@@ -42,8 +42,7 @@ Namespace CustomControls
         ''' </summary>
         <Category("Custom"),
         Browsable(True),
-         Description("The name of the class to invoke in the DLL. Example: GallanexAddons.AfterDatabaseLock.SDKExample"),
-       TypeConverterAttribute(GetType(System.Windows.Forms.Design.FileNameEditor))>
+         Description("The name of the class to invoke in the DLL. Example: GallanexAddons.AfterDatabaseLock.SDKExample")>
         Public Property DllClass As String
             Set(ByVal value As String)
                 _DllClass = value
@@ -59,8 +58,7 @@ Namespace CustomControls
         <Category("Custom"),
                Browsable(True),
                 Description("The name of the method to invoke in the class. Example: RunCustomCode" & vbCr &
-                    "Method Example: Public Shared Function RunCustomCode(ByVal form As Gallanex.Common.Classes.frmSubEntityItemEditGallanex) As Boolean"),
-                       TypeConverterAttribute(GetType(System.Windows.Forms.Design.FileNameEditor))>
+                    "Method Example: Public Shared Function RunCustomCode(ByVal form As Gallanex.Common.Classes.frmSubEntityItemEditGallanex) As Boolean")>
         Public Property DllMethod As String
             Set(ByVal value As String)
                 _DllMethod = value
