@@ -261,9 +261,10 @@ Namespace CustomControls
                     ' message and get the detailed error dialog, kept topmost and owned by the
                     ' host application.
                     If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-                        Dim db As New frmErrorVB(ex, "uibtnTest_Click")
-                        db.TopMost = True
-                        db.ShowDialog(HostApplication)
+                        Using db As New frmErrorVB(ex, "uibtnTest_Click")
+                            db.TopMost = True
+                            db.ShowDialog(HostApplication)
+                        End Using
                     Else
                         ' With an inner exception its message is shown first, then a blank line,
                         ' then the outer message.
