@@ -309,6 +309,7 @@ Namespace CustomControls
                     ax.Message.StartsWith("Could not find file") Then
                         Dim Error1 As New Gallanex.Common.Utilities.frmErrorVB(ax, "uibtnTest_Click") With {.TopMost = True}
                         Error1.ShowDialog(HostApplication)
+                        Error1.Dispose()
                     Else
 
                         ' Wrapped errors show the inner message above the outer one.
@@ -603,7 +604,7 @@ Namespace CustomControls
 
 #Region "Events"
 
-        Private Sub ColorButtonGallanex_ButtonClick(sender As AttachedTo, e As EventArgs)
+        Private Sub ColorButtonGallanex_ButtonClick(sender As Object, e As EventArgs)
             Try
 
 
