@@ -281,6 +281,7 @@ Namespace CustomControls
                         ' of the CRM window.
                         db.TopMost = True
                         db.ShowDialog(HostApplication)
+                        db.Dispose()
                     Else
                         ' With an inner exception its message is shown first, then a blank line
                         ' from the two carriage returns, then the outer message.
