@@ -179,8 +179,6 @@ Namespace CustomControls
                     ' Preferences are rebuilt on every click from the Documents folder and the
                     ' workgroup path. Nothing is kept between clicks except the last loaded
                     ' DataSet.
-                    Preferences = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V11\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
-
                     Dim DatabasePath = String.Empty
                     ' When the framework is not logged on, the preferences use the database name
                     ' "_Startup" and DatabasePath stays empty.
@@ -189,6 +187,7 @@ Namespace CustomControls
                         DatabasePath = HostFramework.SupplementalFileManager.Workgroup.Path.ToString
                         DatabaseName = HostFramework.CurrentDatabase
                     End If
+                    Preferences = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V11\Gallanex.UI.Toolkit\", DatabasePath, DatabaseName)
                     Preferences.CurrentDatabaseName = DatabaseName
 
                     ' EntityName selects which math-function table is loaded. The loop below reads
@@ -232,6 +231,7 @@ Namespace CustomControls
                         Dim frm As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
                         frm.TopMost = True
                         frm.ShowDialog(HostApplication)
+                        frm.Dispose()
                     Else
                         If ex.InnerException IsNot Nothing Then
                             MessageBox.Show(ex.InnerException.Message & vbCr & vbCr & ex.Message, "Test", MessageBoxButtons.OK, MessageBoxIcon.Error)
