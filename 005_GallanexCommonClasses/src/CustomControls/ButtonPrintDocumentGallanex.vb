@@ -284,10 +284,6 @@ Namespace CustomControls
                 ' HostFramework and the binding properties are set.
                 If Not Me.DesignMode Then
                     Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                    ' Preferences are rebuilt on every click from the Documents folder and the
-                    ' workgroup path.
-                    Preferences = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V11\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
-
                     Dim DatabasePath = String.Empty
                     ' When the framework is not logged on, the preferences use the database name
                     ' "_Startup" and DatabasePath stays empty.
@@ -296,6 +292,9 @@ Namespace CustomControls
                         DatabasePath = HostFramework.SupplementalFileManager.Workgroup.Path.ToString
                         DatabaseName = HostFramework.CurrentDatabase
                     End If
+                    ' Preferences are rebuilt on every click from the Documents folder and the
+                    ' workgroup path.
+                    Preferences = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V11\Gallanex.UI.Toolkit\", DatabasePath, DatabaseName)
                     Preferences.CurrentDatabaseName = DatabaseName
 
                     dsMathFunctions = Preferences.GetMathFunctionsDataSet(EntityName)
