@@ -1453,17 +1453,17 @@ namespace Gallanex.AI.Reports
 
             return t;
         }
-        // --- Band styles ---
-        [ThreadStatic] private static XRControlStyle StyleParentHeader = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleParentRow = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleParentOdd = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleParentEven = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleChildHeader = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleChildRow = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleChildOdd = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleChildEven = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleFooter = new XRControlStyle();
-        [ThreadStatic] private static XRControlStyle StyleFooterGroup = new XRControlStyle();
+        // --- Band styles --- (made afresh for each report by InitStyles, per building thread)
+        [ThreadStatic] private static XRControlStyle StyleParentHeader;
+        [ThreadStatic] private static XRControlStyle StyleParentRow;
+        [ThreadStatic] private static XRControlStyle StyleParentOdd;
+        [ThreadStatic] private static XRControlStyle StyleParentEven;
+        [ThreadStatic] private static XRControlStyle StyleChildHeader;
+        [ThreadStatic] private static XRControlStyle StyleChildRow;
+        [ThreadStatic] private static XRControlStyle StyleChildOdd;
+        [ThreadStatic] private static XRControlStyle StyleChildEven;
+        [ThreadStatic] private static XRControlStyle StyleFooter;
+        [ThreadStatic] private static XRControlStyle StyleFooterGroup;
         private static void ApplyBaseStyle(Color backColor, Color foreColor, Color headerBack, Color border, Font font = null)
         {
             // A null font defaults to Segoe UI 9 regular.
