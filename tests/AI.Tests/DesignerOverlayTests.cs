@@ -18,12 +18,12 @@ namespace AI.Tests
     public class DesignerOverlayTests
     {
         /// <summary>
-        /// Behind the licence check (the nag window closed, the demo state), the panel's Designer lays the overlay
-        /// over the contact detail layout with the AI layout's button; the button is selected and moved, and the
-        /// toolbar's Close saves the layout, after which the plug-in puts the button back on the layout at its new place.
+        /// The sample database whose contact detail layout is Contact.cly, with <paramref name="saved"/> as its AI layout;
+        /// behind the licence check (the nag window closed, the demo state) the plug-in is loaded and logged on, and the
+        /// panel's Designer lays the overlay over the detail view. The act gets the AI layout's file, the title of an AI
+        /// error window shown while logging on (closed), the detail view and the overlay.
         /// </summary>
-        [Fact]
-        public void DesignerMovesAButtonAndSavesTheLayout()
+        private static void WithDesigner(ButtonLayout saved, Action<string, string, Control, DesignOverlay> act)
         {
             string data = Path.Combine(Path.GetTempPath(), "act-" + Guid.NewGuid().ToString("N"), "sample.xml");
             Directory.CreateDirectory(Path.GetDirectoryName(data));
@@ -32,10 +32,7 @@ namespace AI.Tests
             string layouts = Path.Combine(Path.GetDirectoryName(data), "sample-database files", "Layouts");
             Directory.CreateDirectory(layouts);
             string aiLayout = Path.Combine(layouts, "Contact.cly.ai");
-            var saved = new ButtonLayout();
-            saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Call back", EventType = Enumerators.AiDesignMode.Button, Left = 40, Top = 120, Width = 100, Height = 30 });
-            var serializer = new XmlSerializer(typeof(ButtonLayout));
-            using (var file = File.Create(aiLayout)) serializer.Serialize(file, saved);
+            using (var file = File.Create(aiLayout)) new XmlSerializer(typeof(ButtonLayout)).Serialize(file, saved);
 
             AIAU plugin = Assert.Single(ActHost.PluginLoader.CreatePlugins(typeof(AIAU).Assembly).OfType<AIAU>());
             string error = null;
@@ -56,14 +53,28 @@ namespace AI.Tests
                 app.Show();
                 app.Logon(data, "Alex Reed", "");
                 hand.Stop();
-                Assert.Null(error);
 
                 Control detail = app.Controls.Find("PanelDetail", true).Single();
-                var designer = (Button)app.Controls.Find("btnDesigner", true).Single();
-                designer.PerformClick();
+                ((Button)app.Controls.Find("btnDesigner", true).Single()).PerformClick();
                 Application.DoEvents();
+                act(aiLayout, error, detail, detail.Controls.OfType<DesignOverlay>().Single());
+                plugin.OnUnLoad();
+            }
+        }
 
-                var overlay = detail.Controls.OfType<DesignOverlay>().Single();
+        /// <summary>
+        /// Behind the licence check (the nag window closed, the demo state), the panel's Designer lays the overlay
+        /// over the contact detail layout with the AI layout's button; the button is selected and moved, and the
+        /// toolbar's Close saves the layout, after which the plug-in puts the button back on the layout at its new place.
+        /// </summary>
+        [Fact]
+        public void DesignerMovesAButtonAndSavesTheLayout()
+        {
+            var saved = new ButtonLayout();
+            saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Call back", EventType = Enumerators.AiDesignMode.Button, Left = 40, Top = 120, Width = 100, Height = 30 });
+            WithDesigner(saved, (aiLayout, error, detail, overlay) =>
+            {
+                Assert.Null(error);
                 ButtonAI button = overlay.Controls.OfType<ButtonAI>().Single(b => b.ButtonName == "Call back");
                 Assert.Equal(40, button.Left);
                 // A click on the button selects it (the right button: no drag); the overlay moves the selection.
@@ -77,13 +88,12 @@ namespace AI.Tests
 
                 Assert.Empty(detail.Controls.OfType<DesignOverlay>());
                 ButtonLayoutInfo info;
-                using (var file = File.OpenRead(aiLayout)) info = ((ButtonLayout)serializer.Deserialize(file)).Buttons.Single();
+                using (var file = File.OpenRead(aiLayout)) info = ((ButtonLayout)new XmlSerializer(typeof(ButtonLayout)).Deserialize(file)).Buttons.Single();
                 Assert.Equal(50, info.Left);
                 Assert.Equal("Contact", info.LayoutName);
                 ButtonAI placed = detail.Controls.OfType<ButtonAI>().Single(b => b.ButtonName == "Call back");
                 Assert.Equal(50, placed.Left);
-                plugin.OnUnLoad();
-            }
+            });
         }
 
         /// <summary>
@@ -93,44 +103,18 @@ namespace AI.Tests
         [Fact]
         public void DesignerAndLayoutKeepTheSavedStackingOrder()
         {
-            string data = Path.Combine(Path.GetTempPath(), "act-" + Guid.NewGuid().ToString("N"), "sample.xml");
-            Directory.CreateDirectory(Path.GetDirectoryName(data));
-            File.WriteAllText(data, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"))
-                .Replace("</ActDatabase>", "<Preference><Key>/CONTACT/DEFAULTLAYOUT</Key><Value>Contact.cly</Value></Preference></ActDatabase>"));
-            string layouts = Path.Combine(Path.GetDirectoryName(data), "sample-database files", "Layouts");
-            Directory.CreateDirectory(layouts);
             var saved = new ButtonLayout();
             saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Front", EventType = Enumerators.AiDesignMode.Button, Left = 40, Top = 120, Width = 100, Height = 30, ZIndex = 0 });
             saved.Buttons.Add(new ButtonLayoutInfo { ButtonName = "Back", EventType = Enumerators.AiDesignMode.Button, Left = 60, Top = 130, Width = 100, Height = 30, ZIndex = 1 });
-            using (var file = File.Create(Path.Combine(layouts, "Contact.cly.ai"))) new XmlSerializer(typeof(ButtonLayout)).Serialize(file, saved);
-
-            AIAU plugin = Assert.Single(ActHost.PluginLoader.CreatePlugins(typeof(AIAU).Assembly).OfType<AIAU>());
-            var hand = new Timer { Interval = 150 };
-            hand.Tick += (s, e) =>
+            WithDesigner(saved, (aiLayout, error, detail, overlay) =>
             {
-                foreach (Form form in Application.OpenForms.Cast<Form>().ToList())
-                    if (form.Visible && (form is Gallanex.AI.registration.frmNagRegistrationAI || form is Gallanex.AI.UI.forms.frmAiError)) form.Close();
-            };
-            hand.Start();
-            using (var app = new ActApplication())
-            {
-                plugin.OnLoad(app);
-                app.Show();
-                app.Logon(data, "Alex Reed", "");
-                hand.Stop();
-
-                Control detail = app.Controls.Find("PanelDetail", true).Single();
-                ((Button)app.Controls.Find("btnDesigner", true).Single()).PerformClick();
-                Application.DoEvents();
-                var overlay = detail.Controls.OfType<DesignOverlay>().Single();
                 Func<Control, string, int> index = (parent, name) => parent.Controls.GetChildIndex(parent.Controls.OfType<ButtonAI>().Single(b => b.ButtonName == name));
                 Assert.True(index(overlay, "Front") < index(overlay, "Back"));
 
                 ((Button)overlay.Toolbar.Controls.Find("btnClose", true).Single()).PerformClick();
                 Application.DoEvents();
                 Assert.True(index(detail, "Front") < index(detail, "Back"));
-                plugin.OnUnLoad();
-            }
+            });
         }
     }
 }
