@@ -128,8 +128,8 @@ Partial Public Class GridExFunctions
                                     theRow.Item("fieldvalue") = section.section.ToString.Trim.Substring(2, section.section.ToString.Trim.Substring(2).IndexOf("-"))
                                     theRow.Item("fieldvalue2") = section.section.ToString.Trim.Substring(section.section.ToString.Trim.IndexOf("-") + 1, section.section.ToString.Trim.Substring(section.section.ToString.Trim.IndexOf("-") + 1).Length - 1)
 
-                                ElseIf section.section.ToString.ToUpper.IndexOf("NULL") <> -1 Then
-                                    If section.section.ToString.ToUpper.IndexOf("!NULL") <> -1 Then
+                                ElseIf section.section.ToString.Trim.ToUpper = "NULL" Or section.section.ToString.Trim.ToUpper = "!NULL" Or section.section.ToString.Trim.ToUpper = "NOTNULL" Then
+                                    If section.section.ToString.Trim.ToUpper <> "NULL" Then
                                         theRow.Item("operator") = "13"
 
                                         theRow.Item("fieldvalue") = section.section.ToString.Trim
@@ -207,6 +207,7 @@ Partial Public Class GridExFunctions
 
         Dim curValue As String = String.Empty
         Dim currcolname As String = String.Empty
+        Dim orGroup As Janus.Windows.GridEX.GridEXFilterCondition = Nothing
 
 
         'Iterate the rows in the filter temp table
@@ -221,6 +222,12 @@ Partial Public Class GridExFunctions
                     'We are on a new column, reset values
                     curValue = String.Empty
                     currcolname = CStr(rowCheck.Item("fieldname"))
+
+                    'Alternatives for one column are grouped, and the group is joined with AND
+                    If rowCheck.Item("operatorCondition") = "OR" Then
+                        orGroup = New Janus.Windows.GridEX.GridEXFilterCondition
+                        currFilter.AddCondition(LogicalOperator.And, orGroup)
+                    End If
 
                 End If
 
@@ -260,8 +267,24 @@ Partial Public Class GridExFunctions
                                 Else
                                     ' A single typed date matches that whole day. The range
                                     ' runs from midnight of that day to one tick before the
-                                    ' next midnight.
-                                    tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.Between, DateTime.Parse(CStr(rowCheck.Item("fieldvalue"))), DateTime.Parse(CStr(rowCheck.Item("fieldvalue"))).AddDays(1).Subtract(New TimeSpan(1)))
+                                    ' next midnight. A comparison prefix is applied against
+                                    ' that day.
+                                    Dim dayStart As DateTime = DateTime.Parse(CStr(rowCheck.Item("fieldvalue")))
+                                    Dim dayEnd As DateTime = dayStart.AddDays(1).Subtract(New TimeSpan(1))
+                                    Select Case rowCheck.Item("operator").ToString
+                                        Case "1"
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.NotBetween, dayStart, dayEnd)
+                                        Case "2"
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.GreaterThan, dayEnd)
+                                        Case "5"
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.LessThanOrEqualTo, dayEnd)
+                                        Case "3"
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.LessThan, dayStart)
+                                        Case "4"
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.GreaterThanOrEqualTo, dayStart)
+                                        Case Else
+                                            tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, ConditionOperator.Between, dayStart, dayEnd)
+                                    End Select
                                 End If
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK)
@@ -296,7 +319,7 @@ Partial Public Class GridExFunctions
 
                 'Add the condition to the condition builder
                 If rowCheck.Item("operatorCondition") = "OR" Then
-                    currFilter.AddCondition(LogicalOperator.Or, tempCondition)
+                    orGroup.AddCondition(LogicalOperator.Or, tempCondition)
                 Else
                     currFilter.AddCondition(LogicalOperator.And, tempCondition)
                 End If
@@ -333,9 +356,19 @@ Partial Public Class GridExFunctions
                     Case "1" 'not equal
                         curValue = "<>" + rowCheck.Item("fieldvalue")
                     Case "8" 'Contains
-                        curValue = "$" + rowCheck.Item("fieldvalue")
+                        If rowCheck.Item("operatorCondition") = "OR" AndAlso curValue <> String.Empty Then
+                            curValue = curValue + ",$" + rowCheck.Item("fieldvalue")
+                        Else
+                            curValue = "$" + rowCheck.Item("fieldvalue")
+                        End If
                     Case "9" 'Does not contain
                         curValue = "!$" + rowCheck.Item("fieldvalue")
+                    Case "10" 'Begins with
+                        If rowCheck.Item("operatorCondition") = "OR" AndAlso curValue <> String.Empty Then
+                            curValue = curValue + "," + rowCheck.Item("fieldvalue") + "*"
+                        Else
+                            curValue = rowCheck.Item("fieldvalue") + "*"
+                        End If
                     Case Else
                         If rowCheck.Item("operatorCondition") = "OR" Then
                             If curValue = String.Empty Then

@@ -136,13 +136,12 @@ Partial Public Class GridExFunctions
                                     ' "!(10-20)" gives "10" here and "20" below.
                                     mRow("fieldvalue") = oEntry.section.ToString.Trim.Substring(2, oEntry.section.ToString.Trim.Substring(2).IndexOf("-"))
                                     mRow("fieldvalue2") = oEntry.section.ToString.Trim.Substring(oEntry.section.ToString.Trim.IndexOf("-") + 1, oEntry.section.ToString.Trim.Substring(oEntry.section.ToString.Trim.IndexOf("-") + 1).Length - 1)
-                                ElseIf oEntry.section.ToString.ToUpper.IndexOf("NULL") <> -1 Then
+                                ElseIf oEntry.section.ToString.Trim.ToUpper = "NULL" Or oEntry.section.ToString.Trim.ToUpper = "!NULL" Or oEntry.section.ToString.Trim.ToUpper = "NOTNULL" Then
                                     'Null
-                                    If oEntry.section.ToString.ToUpper.IndexOf("!NULL") <> -1 Then
+                                    If oEntry.section.ToString.Trim.ToUpper <> "NULL" Then
                                         'Not Null
                                         mRow("operator") = "13"
-                                        ' NULL is matched anywhere in the term, and the whole
-                                        ' trimmed term is kept as the value.
+                                        ' The whole trimmed term is kept as the value.
                                         mRow("fieldvalue") = oEntry.section.ToString.Trim
                                     Else
                                         mRow("operator") = "12"
@@ -198,6 +197,7 @@ Partial Public Class GridExFunctions
 
             Dim fltrCompare As String = String.Empty
             Dim colFieldname As String = String.Empty
+            Dim orGroup As GridEXFilterCondition = Nothing
 
             Try
                 fltrCompare = String.Empty
@@ -208,6 +208,12 @@ Partial Public Class GridExFunctions
                     If colFieldname <> mRow("fieldname") Then
                         fltrCompare = String.Empty
                         colFieldname = mRow("fieldname")
+                        ' The terms of one column's comma list are grouped, and the group is
+                        ' joined with AND.
+                        If mRow("operatorCondition") = "OR" Then
+                            orGroup = New GridEXFilterCondition
+                            flt_Condition.AddCondition(LogicalOperator.And, orGroup)
+                        End If
                     End If
 
                     Dim col As New GridEXColumn
@@ -245,10 +251,25 @@ Partial Public Class GridExFunctions
                                 If mRow("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
                                     cond = New GridEXFilterCondition(col, op, mRow("fieldvalue"))
                                 Else
-                                    ' A single date D becomes Between D 00:00 and D plus one day
-                                    ' minus one tick (23:59:59.9999999), so every time on that day
-                                    ' matches. The typed operator is not used in this branch.
-                                    cond = New GridEXFilterCondition(col, ConditionOperator.Between, Date.Parse(mRow("fieldvalue")), Date.Parse(mRow("fieldvalue")).AddDays(1).Subtract(New TimeSpan(1)))
+                                    ' A single date D stands for D 00:00 to D plus one day minus
+                                    ' one tick (23:59:59.9999999), so every time on that day
+                                    ' matches; a typed comparison is applied against that day.
+                                    Dim dayStart As Date = Date.Parse(mRow("fieldvalue"))
+                                    Dim dayEnd As Date = dayStart.AddDays(1).Subtract(New TimeSpan(1))
+                                    Select Case mRow("operator").ToString
+                                        Case "1"
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.NotBetween, dayStart, dayEnd)
+                                        Case "2"
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.GreaterThan, dayEnd)
+                                        Case "5"
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.LessThanOrEqualTo, dayEnd)
+                                        Case "3"
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.LessThan, dayStart)
+                                        Case "4"
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.GreaterThanOrEqualTo, dayStart)
+                                        Case Else
+                                            cond = New GridEXFilterCondition(col, ConditionOperator.Between, dayStart, dayEnd)
+                                    End Select
                                 End If
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK)
@@ -277,14 +298,14 @@ Partial Public Class GridExFunctions
                     End If
 
                     If mRow("operatorCondition") = "OR" Then
-                        flt_Condition.AddCondition(LogicalOperator.Or, cond)
+                        orGroup.AddCondition(LogicalOperator.Or, cond)
                     Else
                         flt_Condition.AddCondition(LogicalOperator.And, cond)
                     End If
 
-                    ' Builds the text written back into the filter cell. Operators 10 and 12 to 15
-                    ' fall to Case Else, which writes the bare value. OR terms there are joined
-                    ' with commas, so two such terms "a" and "b" give "a,b".
+                    ' Builds the text written back into the filter cell. Operators 12 to 15 fall to
+                    ' Case Else, which writes the bare value. OR terms there are joined with commas,
+                    ' so two such terms "a" and "b" give "a,b".
                     Select Case mRow("operator").ToString
                         Case "0"
                             Select Case mRow("EditType").ToString
@@ -312,9 +333,19 @@ Partial Public Class GridExFunctions
                         Case "1"
                             fltrCompare = CStr("<>" + mRow("fieldvalue"))
                         Case "8"
-                            fltrCompare = CStr("$" + mRow("fieldvalue"))
+                            If mRow("operatorCondition") = "OR" AndAlso fltrCompare <> String.Empty Then
+                                fltrCompare = CStr(fltrCompare + ",$" + mRow("fieldvalue"))
+                            Else
+                                fltrCompare = CStr("$" + mRow("fieldvalue"))
+                            End If
                         Case "9"
                             fltrCompare = CStr("!$" + mRow("fieldvalue"))
+                        Case "10"
+                            If mRow("operatorCondition") = "OR" AndAlso fltrCompare <> String.Empty Then
+                                fltrCompare = CStr(fltrCompare + "," + mRow("fieldvalue") + "*")
+                            Else
+                                fltrCompare = CStr(mRow("fieldvalue") + "*")
+                            End If
                         Case Else
                             If mRow("operatorCondition") = "OR" Then
                                 If fltrCompare = String.Empty Then

@@ -101,8 +101,8 @@ Partial Public Class GridExFunctions
                                 mRow.Item("fieldvalue") = token.section.ToString.Trim.Substring(2, token.section.ToString.Trim.Substring(2).IndexOf("-"))
                                 mRow.Item("fieldvalue2") = token.section.ToString.Trim.Substring(token.section.ToString.Trim.IndexOf("-") + 1, token.section.ToString.Trim.Substring(token.section.ToString.Trim.IndexOf("-") + 1).Length - 1)
                                 'check for word Null (being Null)
-                            ElseIf token.section.ToString.ToUpper.IndexOf("NULL") <> -1 Then
-                                If token.section.ToString.ToUpper.IndexOf("!NULL") <> -1 Then
+                            ElseIf token.section.ToString.Trim.ToUpper = "NULL" Or token.section.ToString.Trim.ToUpper = "!NULL" Or token.section.ToString.Trim.ToUpper = "NOTNULL" Then
+                                If token.section.ToString.Trim.ToUpper <> "NULL" Then
                                     mRow.Item("operator") = "13"    ' MEANS NOT NULL
                                     mRow.Item("fieldvalue") = token.section.ToString.Trim
                                 Else
@@ -158,6 +158,7 @@ Partial Public Class GridExFunctions
         Dim groupCondition As New Janus.Windows.GridEX.GridEXFilterCondition
         Dim cond As String = String.Empty
         Dim lastFieldName As String = String.Empty
+        Dim orGroup As Janus.Windows.GridEX.GridEXFilterCondition = Nothing
         Try
             cond = String.Empty
             For Each row As DataRow In filterRows.Rows
@@ -166,6 +167,12 @@ Partial Public Class GridExFunctions
                 If lastFieldName <> row.Item("fieldname") Then
                     cond = String.Empty
                     lastFieldName = CType(row.Item("fieldname"), String)
+                    ' The values of one column's comma list are grouped, and the group is joined
+                    ' with AND.
+                    If row.Item("operatorCondition") = "OR" Then
+                        orGroup = New Janus.Windows.GridEX.GridEXFilterCondition
+                        groupCondition.AddCondition(Janus.Windows.GridEX.LogicalOperator.And, orGroup)
+                    End If
                 End If
 
                 Dim column As New GridEXColumn
@@ -196,13 +203,26 @@ Partial Public Class GridExFunctions
                                 If Not row.Item("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") = -1 Then
                                     filterCondition_v2 = New GridEXFilterCondition(column, op, row.Item("fieldvalue"))
                                 Else
-                                    ' A single date becomes a whole-day match, whatever operator
-                                    ' was typed. A date D gives Between D 00:00 and D+1 minus one
-                                    ' tick (100 ns), so times within that day still match.
+                                    ' A single date stands for the whole day. A date D gives D 00:00
+                                    ' and D+1 minus one tick (100 ns), so times within that day still
+                                    ' match; a typed comparison is applied against that day.
                                     Dim dateA As Date = Date.Parse(row.Item("fieldvalue"))
                                     Dim dateB As Date = Date.Parse(row.Item("fieldvalue"))
                                     dateB = dateB.AddDays(1)
-                                    filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.Between, dateA, dateB.Subtract(New TimeSpan(1)))
+                                    Select Case row.Item("operator").ToString
+                                        Case "1"
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.NotBetween, dateA, dateB.Subtract(New TimeSpan(1)))
+                                        Case "2"
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.GreaterThan, dateB.Subtract(New TimeSpan(1)))
+                                        Case "5"
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.LessThanOrEqualTo, dateB.Subtract(New TimeSpan(1)))
+                                        Case "3"
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.LessThan, dateA)
+                                        Case "4"
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.GreaterThanOrEqualTo, dateA)
+                                        Case Else
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.Between, dateA, dateB.Subtract(New TimeSpan(1)))
+                                    End Select
 
                                 End If
                             Catch ex As Exception
@@ -233,7 +253,7 @@ Partial Public Class GridExFunctions
                 End If
 
                 If row.Item("operatorCondition") = "OR" Then
-                    groupCondition.AddCondition(Janus.Windows.GridEX.LogicalOperator.Or, filterCondition_v2)
+                    orGroup.AddCondition(Janus.Windows.GridEX.LogicalOperator.Or, filterCondition_v2)
                 Else
                     groupCondition.AddCondition(Janus.Windows.GridEX.LogicalOperator.And, filterCondition_v2)
                 End If
@@ -266,9 +286,19 @@ Partial Public Class GridExFunctions
                     Case "1"
                         cond = CType("<>" + row.Item("fieldvalue"), String)
                     Case "8"
-                        cond = CType("$" + row.Item("fieldvalue"), String)
+                        If row.Item("operatorCondition") = "OR" AndAlso cond <> String.Empty Then
+                            cond = CType(cond + ",$" + row.Item("fieldvalue"), String)
+                        Else
+                            cond = CType("$" + row.Item("fieldvalue"), String)
+                        End If
                     Case "9"
                         cond = CType("!$" + row.Item("fieldvalue"), String)
+                    Case "10"
+                        If row.Item("operatorCondition") = "OR" AndAlso cond <> String.Empty Then
+                            cond = CType(cond + "," + row.Item("fieldvalue") + "*", String)
+                        Else
+                            cond = CType(row.Item("fieldvalue") + "*", String)
+                        End If
                     ' Codes with no prefix form keep the raw value. In an OR list the values are
                     ' rejoined with commas.
                     Case Else
