@@ -67,7 +67,7 @@ Partial Public Class GridExFunctions
 
 			If cRow("FormatStyle_Font") IsNot DBNull.Value Then
 				Dim FontFamilyString As String = cRow("FormatStyle_Font")
-				tmpFormatConditions.FormatStyle.Font = New System.Drawing.Font(FontFamilyString, CSng(cRow("FormatStyle_FontSize")))
+				tmpFormatConditions.FormatStyle.Font = New System.Drawing.Font(FontFamilyString, If(cRow("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CSng(cRow("FormatStyle_FontSize"))))
 			End If
 
 			' This runs after the Font is created, so a stored size is applied last.
@@ -150,7 +150,7 @@ Partial Public Class GridExFunctions
 						' matches today's date and Value2 is cleared. Otherwise FilterDateTo = -7
 						' gives Value1 = seven days before today. FilterDateTo fills Value1 and
 						' FilterDateFrom fills Value2.
-						If (cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0) Then
+						If (cRow("FilterDateFrom") IsNot DBNull.Value AndAlso cRow("FilterDateTo") IsNot DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0) Then
 							tmpFormatConditions.Value1 = Now.Date.ToShortDateString()
 							tmpFormatConditions.Value2 = ""
 						Else
@@ -175,8 +175,8 @@ Partial Public Class GridExFunctions
 			Dim FilterCondition As New Janus.Windows.GridEX.GridEXFilterCondition
 
 			If tmpFormatConditions.Column IsNot Nothing Then
-				If cRow("FilterType").ToUpper() = "BOOLEAN" Then
-					Select Case cRow("Value1")
+				If cRow("FilterType") IsNot DBNull.Value AndAlso cRow("FilterType").ToUpper() = "BOOLEAN" Then
+					Select Case cRow("Value2")
 						Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, cRow("ConditionOperator"), True))
 						Case "Is FALSE", "IsNot FALSE" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, cRow("ConditionOperator"), False))
 					End Select

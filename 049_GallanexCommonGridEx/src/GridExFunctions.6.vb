@@ -69,7 +69,7 @@ Partial Public Class GridExFunctions
                 Dim FontName As String = CStr(cRow("FormatStyle_Font"))
                 ' A font name needs FormatStyle_FontSize to be non-null as well; CSng of
                 ' DBNull throws into the handler below.
-                E1FormatCondition.FormatStyle.Font = New Font(FontName, CSng(cRow("FormatStyle_FontSize")))
+                E1FormatCondition.FormatStyle.Font = New Font(FontName, If(cRow("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CSng(cRow("FormatStyle_FontSize"))))
             End If
             ' The size is applied again after the font, so it also holds when no font name is
             ' stored.
@@ -129,12 +129,11 @@ Partial Public Class GridExFunctions
                             Case Else : E1FormatCondition.Value1 = True
                         End Select
                     Case "DATE"
-                        ' Both date columns are read here before their null checks, so a DATE
-                        ' rule needs both to be non-null. They hold day offsets from today.
+                        ' The date columns hold day offsets from today.
                         ' For example, From -7 and To 0 give Value2 = today minus 7 days and
                         ' Value1 = today. When both are zero, Value1 is today's short date
                         ' string and Value2 is empty.
-                        If Not (cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0) Then
+                        If Not (cRow("FilterDateFrom") IsNot DBNull.Value AndAlso cRow("FilterDateTo") IsNot DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0) Then
                             If Not (cRow("FilterDateTo") Is DBNull.Value) Then E1FormatCondition.Value1 = Now.Date.AddDays(CDbl(cRow("FilterDateTo")))
                             If Not (cRow("FilterDateFrom") Is DBNull.Value) Then E1FormatCondition.Value2 = Now.Date.AddDays(CDbl(cRow("FilterDateFrom")))
                         Else
@@ -157,21 +156,21 @@ Partial Public Class GridExFunctions
 
             E1Filter = New GridEXFilterCondition
             If Not E1FormatCondition.Column Is Nothing Then
-                ' The boolean filter keys on the Value1 text; a value matching none of the
+                ' The boolean filter keys on the Value2 text; a value matching none of the
                 ' cases adds no condition.
-                If cRow("FilterType").ToUpper = "BOOLEAN" Then
-                    Select Case cRow("Value1")
-                        Case "Is TRUE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), True))
-                        Case "Is FALSE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), False))
-                        Case "IsNot TRUE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), True))
-                        Case "IsNot FALSE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), False))
-                        Case "Is NULL" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), True))
-                        Case "IsNot NULL" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), True))
+                If cRow("FilterType") IsNot DBNull.Value AndAlso cRow("FilterType").ToUpper = "BOOLEAN" Then
+                    Select Case cRow("Value2")
+                        Case "Is TRUE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, True))
+                        Case "Is FALSE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, False))
+                        Case "IsNot TRUE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, True))
+                        Case "IsNot FALSE" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, False))
+                        Case "Is NULL" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, True))
+                        Case "IsNot NULL" : E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, True))
                     End Select
                 Else
                     ' Reuses the Value1 computed above, so for DATE rules this is the "to"
                     ' date.
-                    E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, CInt(cRow("ConditionOperator")), CObj(E1FormatCondition.Value1)))
+                    E1Filter.AddCondition(New GridEXFilterCondition(E1FormatCondition.Column, E1FormatCondition.ConditionOperator, CObj(E1FormatCondition.Value1)))
                 End If
             End If
         Catch ex As Exception

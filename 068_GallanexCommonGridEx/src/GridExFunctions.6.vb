@@ -63,7 +63,7 @@ Partial Public Class GridExFunctions
 
             If cRow("FormatStyle_Font") IsNot DBNull.Value Then
                 Dim fontname As String = CStr(cRow("FormatStyle_Font"))
-                fmtCondition.FormatStyle.Font = New Font(fontname, CSng(cRow("FormatStyle_FontSize")))
+                fmtCondition.FormatStyle.Font = New Font(fontname, If(cRow("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CSng(cRow("FormatStyle_FontSize"))))
             End If
 
             ' The size is applied again here on its own, so a row with a size but no font name
@@ -152,7 +152,7 @@ Partial Public Class GridExFunctions
                         ' short date string and Value2 is empty. Otherwise Value1 is a Date taken
                         ' from FilterDateTo and Value2 from FilterDateFrom. For example, From = -7
                         ' and To = 0 gives Value1 = today and Value2 = seven days ago.
-                        If cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0 Then
+                        If cRow("FilterDateFrom") IsNot DBNull.Value AndAlso cRow("FilterDateTo") IsNot DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0 Then
                             fmtCondition.Value1 = Now.Date.ToShortDateString
                             fmtCondition.Value2 = ""
                         Else
@@ -194,9 +194,9 @@ Partial Public Class GridExFunctions
             If fmtCondition.Column IsNot Nothing Then
                 If cRow("FilterType") IsNot DBNull.Value Then
                     If cRow("FilterType").ToUpper() = "BOOLEAN" Then
-                        ' This matches on the row's Value1 text. Texts outside these six add no
-                        ' condition.
-                        Select Case cRow("Value1")
+                        ' This matches on the row's Value2 text, as above. Texts outside these six
+                        ' add no condition.
+                        Select Case cRow("Value2")
                             Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL"
                                 fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, cRow("ConditionOperator"), True))
                             Case "Is FALSE", "IsNot FALSE"
