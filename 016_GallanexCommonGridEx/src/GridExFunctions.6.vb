@@ -80,7 +80,7 @@ Partial Public Class GridExFunctions
                 ' The size is read here without a DBNull check, so a record that stores a font
                 ' name must also store a size. The FontSize assignment below then sets the same
                 ' size again.
-                fc1.FormatStyle.Font = New Font(sName, CSng(cRow.Item("FormatStyle_FontSize")))
+                fc1.FormatStyle.Font = New Font(sName, If(cRow.Item("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CSng(cRow.Item("FormatStyle_FontSize"))))
             End If
 
             If cRow.Item("FormatStyle_FontSize") IsNot DBNull.Value Then
@@ -189,7 +189,7 @@ Partial Public Class GridExFunctions
                         ' zero, Value1 is today's short date and Value2 is blank. Otherwise To
                         ' fills Value1 and From fills Value2: From -3 and To 2 give Value1 = today
                         ' + 2 and Value2 = today - 3.
-                        If cRow.Item("FilterDateFrom") = 0 And cRow.Item("FilterDateTo") = 0 Then
+                        If cRow.Item("FilterDateFrom") IsNot DBNull.Value AndAlso cRow.Item("FilterDateTo") IsNot DBNull.Value AndAlso cRow.Item("FilterDateFrom") = 0 AndAlso cRow.Item("FilterDateTo") = 0 Then
                             'both 0
                             fc1.Value1 = Now.Date.ToShortDateString
                             fc1.Value2 = ""
@@ -276,15 +276,15 @@ Partial Public Class GridExFunctions
             Dim Filter As New GridEXFilterCondition
 
             If fc1.Column IsNot Nothing Then
-                If cRow.Item("FilterType").ToUpper = "BOOLEAN" Then
-                    Dim sValue1 As Object = cRow.Item("Value1")
+                If cRow.Item("FilterType") IsNot DBNull.Value AndAlso cRow.Item("FilterType").ToUpper = "BOOLEAN" Then
+                    Dim sValue1 As Object = cRow.Item("Value2")
                     If sValue1 = "Is TRUE" OrElse sValue1 = "IsNot TRUE" OrElse sValue1 = "Is NULL" OrElse sValue1 = "IsNot NULL" Then
-                        Filter.AddCondition(New GridEXFilterCondition(fc1.Column, CInt(cRow.Item("ConditionOperator")), True))
+                        Filter.AddCondition(New GridEXFilterCondition(fc1.Column, fc1.ConditionOperator, True))
                     ElseIf sValue1 = "Is FALSE" OrElse sValue1 = "IsNot FALSE" Then
-                        Filter.AddCondition(New GridEXFilterCondition(fc1.Column, CInt(cRow.Item("ConditionOperator")), False))
+                        Filter.AddCondition(New GridEXFilterCondition(fc1.Column, fc1.ConditionOperator, False))
                     End If
                 Else
-                    Filter.AddCondition(New GridEXFilterCondition(fc1.Column, CInt(cRow.Item("ConditionOperator")), fc1.Value1))
+                    Filter.AddCondition(New GridEXFilterCondition(fc1.Column, fc1.ConditionOperator, fc1.Value1))
                 End If
             End If
             GridExBaseCon = fc1

@@ -101,12 +101,11 @@ Partial Public Class GridExFunctions
             'font
             '1) font_name 
             Dim sFontName As String
-            ' The font is built with the stored size, so a row with a font name is expected to
-            ' carry FormatStyle_FontSize as well.
+            ' The font is built with the stored size, or the grid's when none is stored.
             If Not cRow("FormatStyle_Font") Is System.DBNull.Value Then
 
                 sFontName = CType(cRow("FormatStyle_Font"), String)
-                BaseCon.FormatStyle.Font = New System.Drawing.Font(sFontName, CType(cRow("FormatStyle_FontSize"), Single))
+                BaseCon.FormatStyle.Font = New System.Drawing.Font(sFontName, If(cRow("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CType(cRow("FormatStyle_FontSize"), Single)))
             End If
 
             '2)font_fontsize
@@ -229,7 +228,7 @@ Partial Public Class GridExFunctions
                     Case "DATE"
                         ' Both offsets zero means "today only". Value1 is then today's date as
                         ' short-date text in the current culture, and Value2 is empty.
-                        If cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0 Then
+                        If cRow("FilterDateFrom") IsNot DBNull.Value AndAlso cRow("FilterDateTo") IsNot DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0 Then
 
                             BaseCon.Value1 = Now.Date.ToShortDateString
                             BaseCon.Value2 = ""
@@ -374,18 +373,18 @@ Partial Public Class GridExFunctions
 
             If Not BaseCon.Column Is Nothing Then
 
-                If cRow("FilterType").ToUpper = "BOOLEAN" Then
-                    Select Case cRow("Value1")
+                If cRow("FilterType") IsNot DBNull.Value AndAlso cRow("FilterType").ToUpper = "BOOLEAN" Then
+                    Select Case cRow("Value2")
                         Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL"
-                            LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, cRow("ConditionOperator"), True))
+                            LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, BaseCon.ConditionOperator, True))
 
                         Case "Is FALSE", "IsNot FALSE"
-                            LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, cRow("ConditionOperator"), False))
+                            LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, BaseCon.ConditionOperator, False))
 
                     End Select
                 Else
 
-                    LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, cRow("ConditionOperator"), BaseCon.Value1))
+                    LEXFilterCondition.AddCondition(New GridEXFilterCondition(BaseCon.Column, BaseCon.ConditionOperator, BaseCon.Value1))
 
                 End If
             End If

@@ -105,7 +105,7 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
 
                 ' The font is built with the size from FormatStyle_FontSize, and FontSize is
                 ' then set again from the same column below.
-                q.FormatStyle.Font = New Font(sFont, CSng(cRow("FormatStyle_FontSize")))
+                q.FormatStyle.Font = New Font(sFont, If(cRow("FormatStyle_FontSize") Is DBNull.Value, m_grid.Font.Size, CSng(cRow("FormatStyle_FontSize"))))
             End If
 
 
@@ -207,7 +207,7 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
                         ' the start date is an empty string. Otherwise each offset counts days
                         ' from today. For example, FilterDateFrom -7 and FilterDateTo 0 give
                         ' Value2 as today minus seven days and Value1 as today.
-                        If cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0 Then
+                        If cRow("FilterDateFrom") IsNot DBNull.Value AndAlso cRow("FilterDateTo") IsNot DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0 Then
                             q.Value1 = Now.Date.ToShortDateString 'End Date
                             q.Value2 = "" 'Start Date
                         Else
@@ -375,20 +375,20 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
 
 
             If Not q.Column Is Nothing Then
-                If cRow("FilterType").ToUpper = "BOOLEAN" Then
+                If cRow("FilterType") IsNot DBNull.Value AndAlso cRow("FilterType").ToUpper = "BOOLEAN" Then
                     '-------------------------------------------------
                     ' Skip It
                     '(Set by the Column Property : TargetColumn)
                     '-------------------------------------------------
-                    Select Case cRow("Value1")
+                    Select Case cRow("Value2")
                         Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL"
-                            c.AddCondition(New GridEXFilterCondition(q.Column, CInt(cRow("ConditionOperator")), True))
+                            c.AddCondition(New GridEXFilterCondition(q.Column, q.ConditionOperator, True))
                         Case "Is FALSE", "IsNot FALSE"
-                            c.AddCondition(New GridEXFilterCondition(q.Column, CInt(cRow("ConditionOperator")), False))
+                            c.AddCondition(New GridEXFilterCondition(q.Column, q.ConditionOperator, False))
                     End Select
 
                 Else
-                    c.AddCondition(New GridEXFilterCondition(q.Column, CInt(cRow("ConditionOperator")), q.Value1))
+                    c.AddCondition(New GridEXFilterCondition(q.Column, q.ConditionOperator, q.Value1))
                 End If
             End If
 
