@@ -103,6 +103,7 @@ Partial Public Class GridExFunctions
     frmProgress.Show()
     frmProgress.Refresh()
 
+    Try
     Dim grp, cIdx, rIdx As Integer
     Dim g As GridEXGroup
     Dim r As GridEXRow
@@ -239,8 +240,10 @@ Partial Public Class GridExFunctions
     HTMLStream.Append(String.Format("Exported on {0}, {1} at {2}", Now.DayOfWeek, Now.ToLongDateString, Now.ToLongTimeString))
 
     HTMLStream.Append(String.Format("{0}{1}</BODY>{0}</HTML>", vbCrLf, vbTab))
+    Finally
     'Clean up
     frmProgress.Close()
+    End Try
 
   End Sub
 

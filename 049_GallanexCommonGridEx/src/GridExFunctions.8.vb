@@ -120,6 +120,7 @@ Partial Public Class GridExFunctions
         progress.Visible = True
         progress.Show()
         progress.Refresh()
+        Try
 
         Dim c As GridEXCell
         Dim col As GridEXColumn
@@ -294,7 +295,9 @@ Partial Public Class GridExFunctions
         HTMLStream.Append(String.Format("{1}{1}<BR>{0}{1}{1}<FONT FACE=""ARIAL"" SIZE=""2"">", Constants.vbNewLine, vbTab))
         HTMLStream.Append(String.Format("Exported on {0}, {1} at {2}", Now.DayOfWeek, Now.ToLongDateString, Now.ToLongTimeString()))
         HTMLStream.Append(String.Format("{0}{1}</BODY>{0}</HTML>", Constants.vbNewLine, vbTab))
+        Finally
         progress.Close()
+        End Try
 
     End Sub
 

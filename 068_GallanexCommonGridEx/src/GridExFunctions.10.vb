@@ -30,6 +30,7 @@ Partial Public Class GridExFunctions
         ' Refresh paints the window now. The export loop runs on this thread and does not
         ' return to the message loop until it ends.
         dlgProgress.Refresh()
+        Try
         '------------------------------------------------------------------------
         Dim col As GridEXColumn
         Dim cell As GridEXCell
@@ -205,7 +206,9 @@ Partial Public Class GridExFunctions
                 End If
             End If
         Next
+        Finally
         dlgProgress.Close()
+        End Try
     End Sub
 
     Public Shared Sub BuildColumnSetLayout(ByRef tbl As GridEXTable, _
@@ -218,6 +221,7 @@ Partial Public Class GridExFunctions
         dlgProgress.Visible = True
         dlgProgress.Show()
         dlgProgress.Refresh()
+        Try
         '------------------------------------------------------------------------
         Dim cs As GridEXColumnSet = New GridEXColumnSet
         Dim col As GridEXColumn
@@ -476,7 +480,9 @@ Partial Public Class GridExFunctions
                 End If
             End If
         Next
+        Finally
         dlgProgress.Close()
+        End Try
     End Sub
 
     Public Shared Sub GetColumnSetHeaderStyle(ByRef cs As GridEXColumnSet, _

@@ -319,6 +319,7 @@ Partial Public Class GridExFunctions
         frmProgressBar.Visible = True
         frmProgressBar.Show()
         frmProgressBar.Refresh()
+        Try
         ' Counted with the same test as the cells below, so COLSPAN values match the real cell
         ' count.
         Dim lngVisibleColumnCount As Long = 0
@@ -480,8 +481,10 @@ Partial Public Class GridExFunctions
         HTMLStream.Append(String.Format("Exported on {0}, {1} at {2}", Now.DayOfWeek, Now.ToLongDateString, Now.ToLongTimeString))
 
         HTMLStream.Append(String.Format("{0}{1}</BODY>{0}</HTML>", vbCrLf, vbTab))
+        Finally
 
         frmProgressBar.Close()
+        End Try
 
     End Sub
 
