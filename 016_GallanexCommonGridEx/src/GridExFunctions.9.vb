@@ -65,8 +65,11 @@ Partial Public Class GridExFunctions
             ' FileMode.Create overwrites an existing file. An IOException here usually means
             ' another program holds the file open.
             Dim FileStream As New System.IO.FileStream(OutputFile, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
-            exp.Export(FileStream)
-            FileStream.Close()
+            Try
+                exp.Export(FileStream)
+            Finally
+                FileStream.Close()
+            End Try
         Catch ioEx As System.IO.IOException
             ' File locked
             MessageBox.Show("The file " & OutputFile & " is open in Excel" & vbCr & vbCr & "Please save your export file to a different location.", "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -117,8 +120,8 @@ Partial Public Class GridExFunctions
 
         td.NoWrap = Not cell.Column.WordWrap
 
-        td.ColSpan = NVL(cell.Column.ColSpan, 1)
-        td.RowSpan = NVL(cell.Column.RowSpan, 1)
+        td.ColSpan = IIf(cell.Column.ColSpan = -1, 1, cell.Column.ColSpan)
+        td.RowSpan = IIf(cell.Column.RowSpan = -1, 1, cell.Column.RowSpan)
         ' The border uses the cell's own background colour, so the 1px edge matches the fill
         ' instead of drawing a contrasting line.
         td.Style.Add("BORDER-RIGHT", ExtractColorString(style.BackColor) & " 1px solid")
@@ -201,8 +204,13 @@ Partial Public Class GridExFunctions
             tc.Style.Add("COLOR", ExtractColorString(Style.ForeColor))
             If Style.FontBold = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
             If Style.FontItalic = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-            If Style.FontStrikeout = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-            If Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            If Style.FontStrikeout = Janus.Windows.GridEX.TriState.True AndAlso Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+            ElseIf Style.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+            ElseIf Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            End If
             tc.Style.Add("FONT-FAMILY", "'" & Style.FontName & "'")
 
             ' The comma is replaced so that cultures with a comma decimal separator still produce
@@ -233,11 +241,11 @@ Partial Public Class GridExFunctions
                     If gridStyle.BackColor.ToArgb <> "0" Then Style.BackColor = gridStyle.BackColor
                     If gridStyle.ForeColor.ToArgb <> "0" Then Style.ForeColor = gridStyle.ForeColor
 
-                    If gridStyle.FontItalic <> Janus.Windows.GridEX.TriState.Default Then Style.FontItalic = gridStyle.Font.Italic
-                    If gridStyle.FontBold <> Janus.Windows.GridEX.TriState.Default Then Style.FontBold = IIf(gridStyle.Font.Bold, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
-                    If gridStyle.FontStrikeout <> Janus.Windows.GridEX.TriState.Default Then Style.FontStrikeout = IIf(gridStyle.Font.Strikeout, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
-                    If gridStyle.FontUnderline <> Janus.Windows.GridEX.TriState.Default Then Style.FontUnderline = IIf(gridStyle.Font.Underline, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
-                    If gridStyle.FontSize > 0 Then Style.FontSize = gridStyle.Font.Size
+                    If gridStyle.FontItalic <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontItalic = gridStyle.Font.Italic
+                    If gridStyle.FontBold <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontBold = IIf(gridStyle.Font.Bold, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
+                    If gridStyle.FontStrikeout <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontStrikeout = IIf(gridStyle.Font.Strikeout, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
+                    If gridStyle.FontUnderline <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontUnderline = IIf(gridStyle.Font.Underline, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
+                    If gridStyle.FontSize > 0 AndAlso Not IsNothing(gridStyle.Font) Then Style.FontSize = gridStyle.Font.Size
                     ' The font name is taken from Font only when the style's own FontName is empty
                     ' or "Arial".
                     If gridStyle.FontName = "" Or gridStyle.FontName = "Arial" Then If Not IsNothing(gridStyle.Font) Then Style.FontName = gridStyle.Font.Name
@@ -257,8 +265,13 @@ Partial Public Class GridExFunctions
             tc.Style.Add("COLOR", ExtractColorString(Style.ForeColor))
             If Style.FontBold = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
             If Style.FontItalic = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-            If Style.FontStrikeout = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-            If Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            If Style.FontStrikeout = Janus.Windows.GridEX.TriState.True AndAlso Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+            ElseIf Style.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+            ElseIf Style.FontUnderline = Janus.Windows.GridEX.TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            End If
             tc.Style.Add("FONT-FAMILY", "'" & Style.FontName & "'")
 
             tc.Style.Add("FONT-SIZE", Style.FontSize.ToString.Replace(",", ".") & "pt")

@@ -100,8 +100,11 @@ Partial Public Class GridExFunctions
             ExportStream = New FileStream(OutputFile, FileMode.Create, _
                 FileAccess.ReadWrite, FileShare.ReadWrite)
 
-            objXLS.Export(ExportStream)
-            ExportStream.Close()
+            Try
+                objXLS.Export(ExportStream)
+            Finally
+                ExportStream.Close()
+            End Try
 
         Catch ex As System.IO.IOException
 

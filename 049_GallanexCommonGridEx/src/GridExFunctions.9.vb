@@ -197,8 +197,13 @@ Partial Public Class GridExFunctions
             tc.Style.Add("COLOR", ExtractColorString(ret.ForeColor))
             If ret.FontBold = TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
             If ret.FontItalic = TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-            If ret.FontStrikeout = TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-            If ret.FontUnderline = TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            If ret.FontStrikeout = TriState.True AndAlso ret.FontUnderline = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+            ElseIf ret.FontStrikeout = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+            ElseIf ret.FontUnderline = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            End If
 
             ' The quotes keep a family name that contains spaces as one CSS value.
             tc.Style.Add("FONT-FAMILY", "'" + ret.FontName + "'")
@@ -224,11 +229,11 @@ Partial Public Class GridExFunctions
                 If Not IsNothing(s) Then
                     If s.BackColor.ToArgb <> "0" Then ret.BackColor = s.BackColor
                     If s.ForeColor.ToArgb <> "0" Then ret.ForeColor = s.ForeColor
-                    If s.FontItalic <> TriState.Inherit Then ret.FontItalic = IIf(s.Font.Italic, TriState.[True], TriState.[False])
-                    If s.FontBold <> TriState.Inherit Then ret.FontBold = IIf(s.Font.Bold, TriState.[True], TriState.[False])
-                    If s.FontStrikeout <> TriState.Inherit Then ret.FontStrikeout = IIf(s.Font.Strikeout, TriState.[True], TriState.[False])
-                    If s.FontUnderline <> TriState.Inherit Then ret.FontUnderline = IIf(s.Font.Underline, TriState.[True], TriState.[False])
-                    If s.FontSize > 0 Then ret.FontSize = s.Font.Size
+                    If s.FontItalic <> TriState.Inherit AndAlso Not IsNothing(s.Font) Then ret.FontItalic = IIf(s.Font.Italic, TriState.[True], TriState.[False])
+                    If s.FontBold <> TriState.Inherit AndAlso Not IsNothing(s.Font) Then ret.FontBold = IIf(s.Font.Bold, TriState.[True], TriState.[False])
+                    If s.FontStrikeout <> TriState.Inherit AndAlso Not IsNothing(s.Font) Then ret.FontStrikeout = IIf(s.Font.Strikeout, TriState.[True], TriState.[False])
+                    If s.FontUnderline <> TriState.Inherit AndAlso Not IsNothing(s.Font) Then ret.FontUnderline = IIf(s.Font.Underline, TriState.[True], TriState.[False])
+                    If s.FontSize > 0 AndAlso Not IsNothing(s.Font) Then ret.FontSize = s.Font.Size
                     ' The font name is copied from s.Font only when FontName is empty or "Arial".
                     ' Any other explicit name stays as the merged FontName.
                     If s.FontName = "" Or s.FontName = "Arial" Then
@@ -251,8 +256,13 @@ Partial Public Class GridExFunctions
             tc.Style.Add("COLOR", ExtractColorString(ret.ForeColor))
             If ret.FontBold = TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
             If ret.FontItalic = TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-            If ret.FontStrikeout = TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-            If ret.FontUnderline = TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            If ret.FontStrikeout = TriState.True AndAlso ret.FontUnderline = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+            ElseIf ret.FontStrikeout = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+            ElseIf ret.FontUnderline = TriState.True Then
+                tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+            End If
 
             tc.Style.Add("FONT-FAMILY", "'" + ret.FontName + "'")
             tc.Style.Add("FONT-SIZE", ret.FontSize.ToString.Replace(",", ".") & "pt")

@@ -52,8 +52,13 @@ Partial Public Class GridExFunctions
                 tc.Style.Add("COLOR", ExtractColorString(trgStyle.ForeColor))
                 If trgStyle.FontBold = TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
                 If trgStyle.FontItalic = TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-                If trgStyle.FontStrikeout = TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-                If trgStyle.FontUnderline = TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+                If trgStyle.FontStrikeout = TriState.True AndAlso trgStyle.FontUnderline = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+                ElseIf trgStyle.FontStrikeout = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+                ElseIf trgStyle.FontUnderline = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+                End If
                 tc.Style.Add("FONT-FAMILY", "'" & trgStyle.FontName & "'")
                 ' Decimal-comma cultures would give "10,5pt"; CSS needs "10.5pt".
                 tc.Style.Add("FONT-SIZE", trgStyle.FontSize.ToString.Replace(",", ".") & "pt")
@@ -77,14 +82,13 @@ Partial Public Class GridExFunctions
                     If Not IsNothing(locStyle) Then
                         If locStyle.BackColor.ToArgb <> CDbl("0") Then trgStyle.BackColor = locStyle.BackColor
                         If locStyle.ForeColor.ToArgb <> CDbl("0") Then trgStyle.ForeColor = locStyle.ForeColor
-                        ' Unlike ExtractStyle, the flags are read from locStyle.Font, so any style
-                        ' with a set flag must also carry a Font; otherwise the exception falls to
-                        ' the Catch and a blank style is returned.
-                        If locStyle.FontItalic <> TriState.NotSet Then trgStyle.FontItalic = CType(locStyle.Font.Italic, TriState)
-                        If locStyle.FontBold <> TriState.NotSet Then trgStyle.FontBold = CType(IIf(locStyle.Font.Bold, TriState.True, TriState.False), TriState)
-                        If locStyle.FontStrikeout <> TriState.NotSet Then trgStyle.FontStrikeout = CType(IIf(locStyle.Font.Strikeout, TriState.True, TriState.False), TriState)
-                        If locStyle.FontUnderline <> TriState.NotSet Then trgStyle.FontUnderline = CType(IIf(locStyle.Font.Underline, TriState.True, TriState.False), TriState)
-                        If locStyle.FontSize > 0 Then trgStyle.FontSize = locStyle.Font.Size
+                        ' Unlike ExtractStyle, the flags are read from locStyle.Font; a style with
+                        ' no Font sets none of them.
+                        If locStyle.FontItalic <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontItalic = CType(locStyle.Font.Italic, TriState)
+                        If locStyle.FontBold <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontBold = CType(IIf(locStyle.Font.Bold, TriState.True, TriState.False), TriState)
+                        If locStyle.FontStrikeout <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontStrikeout = CType(IIf(locStyle.Font.Strikeout, TriState.True, TriState.False), TriState)
+                        If locStyle.FontUnderline <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontUnderline = CType(IIf(locStyle.Font.Underline, TriState.True, TriState.False), TriState)
+                        If locStyle.FontSize > 0 AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontSize = locStyle.Font.Size
                         ' The font name is copied from Font only when the style's own name is
                         ' empty or "Arial", so other explicit names are kept.
                         If locStyle.FontName = "" Or locStyle.FontName = "Arial" Then If Not IsNothing(locStyle.Font) Then trgStyle.FontName = locStyle.Font.Name
@@ -104,8 +108,13 @@ Partial Public Class GridExFunctions
                 tc.Style.Add("COLOR", ExtractColorString(trgStyle.ForeColor))
                 If trgStyle.FontBold = TriState.True Then tc.Style.Add("FONT-WEIGHT", "BOLD")
                 If trgStyle.FontItalic = TriState.True Then tc.Style.Add("FONT-STYLE", "ITALIC")
-                If trgStyle.FontStrikeout = TriState.True Then tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
-                If trgStyle.FontUnderline = TriState.True Then tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+                If trgStyle.FontStrikeout = TriState.True AndAlso trgStyle.FontUnderline = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH UNDERLINE")
+                ElseIf trgStyle.FontStrikeout = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "LINE-THROUGH")
+                ElseIf trgStyle.FontUnderline = TriState.True Then
+                    tc.Style.Add("TEXT-DECORATION", "UNDERLINE")
+                End If
                 tc.Style.Add("FONT-FAMILY", "'" & trgStyle.FontName & "'")
                 tc.Style.Add("FONT-SIZE", trgStyle.FontSize.ToString.Replace(",", ".") & "pt")
                 Return trgStyle
@@ -167,8 +176,11 @@ Partial Public Class GridExFunctions
                 ' FileMode.Create truncates an existing file. An IOException, such as the file
                 ' being held open in Excel, goes to the first Catch.
                 Dim fs As New FileStream(OutputFile, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
-                Exporter.Export(fs)
-                fs.Close()
+                Try
+                    Exporter.Export(fs)
+                Finally
+                    fs.Close()
+                End Try
                 GC.Collect()
             Catch ex As System.IO.IOException
                 MessageBox.Show("The file " & OutputFile & " is open in Excel" & vbCr & vbCr & "Please save your export file to a different location.", "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
