@@ -32,9 +32,8 @@ Public Class Sorting
             SortColumnXName = LCase(x.Name)
             SortColumnYName = LCase(y.Name)
 
-            ' String.CompareTo uses the current culture, so the order can differ between machines
-            ' with different culture settings.
-            Return SortColumnXName.CompareTo(SortColumnYName)
+            ' Uses the CompareInfo and options given to the constructor.
+            Return myComp.Compare(SortColumnXName, SortColumnYName, myOptions)
 
         End Function 'IComparer.Compare
 
@@ -63,7 +62,7 @@ Public Class Sorting
             SortColumnXName = LCase(x.Key)
             SortColumnYName = LCase(y.Key)
 
-            Return SortColumnXName.CompareTo(SortColumnYName)
+            Return myComp.Compare(SortColumnXName, SortColumnYName, myOptions)
 
         End Function
 
@@ -92,7 +91,7 @@ Public Class Sorting
             SortColumnXName = LCase(x.datamember)
             SortColumnYName = LCase(y.datamember)
 
-            Return SortColumnXName.CompareTo(SortColumnYName)
+            Return myComp.Compare(SortColumnXName, SortColumnYName, myOptions)
 
         End Function
 
@@ -121,7 +120,7 @@ Public Class Sorting
             SortColumnXName = LCase(x.caption)
             SortColumnYName = LCase(y.caption)
 
-            Return SortColumnXName.CompareTo(SortColumnYName)
+            Return myComp.Compare(SortColumnXName, SortColumnYName, myOptions)
 
         End Function
 
@@ -162,7 +161,7 @@ Public Class Sorting
                     ElseIf sType = ACTData.ACTTableName.Activity.ToString Then
                         sPrefix = "[Activity] "
                     ElseIf sType = ACTData.ACTTableName.Association.ToString Then
-                        sPrefix = "[Association]"
+                        sPrefix = "[Association] "
                     ElseIf sType = ACTData.ACTTableName.Attachment.ToString Then
                         sPrefix = "[Attachment] "
                     ElseIf sType = ACTData.ACTTableName.Company.ToString Then

@@ -31,13 +31,14 @@ Public Class Sorting
 
         ''' <summary>
         ''' x and y are late bound and must expose Name, or a MissingMemberException is thrown. Both
-        ''' names are lowercased and then compared with the current culture.
+        ''' names are lowercased and then compared with the CompareInfo and options given to the
+        ''' constructor.
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim s1, s2 As String
             s1 = LCase(x.Name)
             s2 = LCase(y.Name)
-            Return s1.CompareTo(s2)
+            Return myComp.Compare(s1, s2, myOptions)
         End Function
     End Class
 
@@ -60,7 +61,7 @@ Public Class Sorting
             Dim s1, s2 As String
             s1 = LCase(x.Key)
             s2 = LCase(y.Key)
-            Return s1.CompareTo(s2)
+            Return myComp.Compare(s1, s2, myOptions)
         End Function
     End Class
     ' Define a property sorter by implementing the IComparer interface.
@@ -82,7 +83,7 @@ Public Class Sorting
             Dim s1, s2 As String
             s1 = LCase(x.datamember)
             s2 = LCase(y.datamember)
-            Return s1.CompareTo(s2)
+            Return myComp.Compare(s1, s2, myOptions)
         End Function
     End Class
 
@@ -105,7 +106,7 @@ Public Class Sorting
             Dim s1, s2 As String
             s1 = LCase(x.caption)
             s2 = LCase(y.caption)
-            Return s1.CompareTo(s2)
+            Return myComp.Compare(s1, s2, myOptions)
         End Function
     End Class
 
@@ -140,7 +141,7 @@ Public Class Sorting
                             sPrefix = "[Activity] "
 
                         Case Is = ACTData.ACTTableName.ASSOCIATION.ToString()
-                            sPrefix = "[Association]"
+                            sPrefix = "[Association] "
 
                         Case Is = ACTData.ACTTableName.ATTACHMENT.ToString()
                             sPrefix = "[Attachment] "

@@ -34,13 +34,13 @@ Public Class Sorting
 
         ''' <summary>
         ''' x and y are late bound, so any object with a Name member works. The lowered names
-        ''' are ordered by String.CompareTo under the current culture.
+        ''' are ordered by the CompareInfo and options given to the constructor.
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
             Dim strX, strY As String
             strX = LCase(x.Name)
             strY = LCase(y.Name)
-            Return strX.CompareTo(strY)
+            Return myComp.Compare(strX, strY, myOptions)
         End Function
 
     End Class
@@ -64,7 +64,7 @@ Public Class Sorting
             Dim strX, strY As String
             strX = LCase(x.Key)
             strY = LCase(y.Key)
-            Return strX.CompareTo(strY)
+            Return myComp.Compare(strX, strY, myOptions)
         End Function
 
     End Class
@@ -89,7 +89,7 @@ Public Class Sorting
             Dim strX, strY As String
             strX = LCase(x.datamember)
             strY = LCase(y.datamember)
-            Return strX.CompareTo(strY)
+            Return myComp.Compare(strX, strY, myOptions)
         End Function
 
     End Class
@@ -113,7 +113,7 @@ Public Class Sorting
             Dim strX, strY As String
             strX = LCase(x.caption)
             strY = LCase(y.caption)
-            Return strX.CompareTo(strY)
+            Return myComp.Compare(strX, strY, myOptions)
         End Function
 
     End Class
@@ -171,7 +171,7 @@ Public Class Sorting
                         Case ACTTableName.Activity.ToString
                             strPrefix = "[Activity] "
                         Case ACTTableName.Association.ToString
-                            strPrefix = "[Association]"
+                            strPrefix = "[Association] "
                         Case ACTTableName.Attachment.ToString
                             strPrefix = "[Attachment] "
                         Case ACTTableName.Company.ToString
