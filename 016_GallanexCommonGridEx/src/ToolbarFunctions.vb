@@ -11,14 +11,17 @@ Public Class ToolbarFunctions
     ''' </summary>
     Public Shared Sub ToolbarSaveLayout(ByVal LayoutFileName As String, ByRef UiCommandManager As UICommandManager)
 
-        Try
-            Dim myStream As FileStream
+        Dim myStream As FileStream = Nothing
 
+        Try
             myStream = New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
             UiCommandManager.SaveLayoutFile(myStream)
             myStream.Close()
         Catch ex As Exception
             LogError.Write(ex, "GridExSaveLayouts-" & LayoutFileName)
+            If myStream IsNot Nothing Then
+                myStream.Close()
+            End If
         End Try
 
     End Sub
@@ -48,7 +51,7 @@ Public Class ToolbarFunctions
                         ' The empty factory name stops the recursion after one level. The
                         ' recursive call also sets the tag, so this call then skips its own
                         ' styling block.
-                        ToolbarLoadLayout(FactoryLayoutName, "", UiCommandManager, False)
+                        ToolbarLoadLayout(FactoryLayoutName, "", UiCommandManager, inACT)
                     End If
 
                     ' The tag marks a manager that has already been restyled. Once it is set,

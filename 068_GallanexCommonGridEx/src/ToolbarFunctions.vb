@@ -13,11 +13,12 @@ Public Class ToolbarFunctions
 
         End If
 
+        Dim oFileStream As System.IO.FileStream = Nothing
         Try
             Dim bSafeMode As Boolean = False
             ' FileMode.Create truncates an existing file, so a shorter layout leaves no old bytes
             ' behind.
-            Dim oFileStream As New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create, _
+            oFileStream = New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create, _
                                                         System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
 
 
@@ -25,6 +26,7 @@ Public Class ToolbarFunctions
             oFileStream.Close()
         Catch ex As Exception
             LogError.Write(ex, "GridExSaveLayouts-" & LayoutFileName)
+            If oFileStream IsNot Nothing Then oFileStream.Close()
         End Try
     End Sub
 
