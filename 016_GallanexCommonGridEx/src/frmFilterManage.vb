@@ -29,13 +29,9 @@ Public Class frmFilterManage
         Try
             PopulateFilterList()
 
-            If mGrid.RootTable.FilterCondition Is Nothing Then
-                UiBtnSave.Enabled = False
-            End If
+            UiBtnSave.Enabled = Not mGrid.RootTable.FilterCondition Is Nothing
 
-            If mGrid.RootTable.FilterCondition Is Nothing Then
-                uiBtnClear.Enabled = False
-            End If
+            uiBtnClear.Enabled = Not mGrid.RootTable.FilterCondition Is Nothing
 
             ' Run and Remove act on the selected entry, so they are disabled when the list is
             ' empty.
@@ -93,7 +89,7 @@ Public Class frmFilterManage
 
     Private Sub UiBtnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UiBtnSave.Click
         Try
-            Dim frmDataEntryTextBox As New Gallanex.Common.Utilities.frmDataEntryTextBox
+            Using frmDataEntryTextBox As New Gallanex.Common.Utilities.frmDataEntryTextBox
             frmDataEntryTextBox.label1.Text = "Enter filter name:"
 
             If frmDataEntryTextBox.ShowDialog() = DialogResult.OK Then
@@ -109,6 +105,7 @@ Public Class frmFilterManage
 
                 UpdateUI()
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "usrFilterGridEx:UiBtnSave_Click")
@@ -154,6 +151,8 @@ Public Class frmFilterManage
         Try
             If Not ListBoxFilters.SelectedItem Is Nothing Then
                 mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, Janus.Windows.GridEX.GridEXStoredFilter).FilterCondition
+                UiBtnSave.Enabled = True
+                uiBtnClear.Enabled = True
             End If
         Catch ex As Exception
             LogError.Write(ex, "UiBtnSelect_Click")
@@ -164,6 +163,8 @@ Public Class frmFilterManage
         Try
             If Not ListBoxFilters.SelectedItem Is Nothing Then
                 mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, Janus.Windows.GridEX.GridEXStoredFilter).FilterCondition
+                UiBtnSave.Enabled = True
+                uiBtnClear.Enabled = True
             End If
         Catch ex As Exception
             LogError.Write(ex, "ListBoxFilters_DoubleClick")

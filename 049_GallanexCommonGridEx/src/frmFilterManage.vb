@@ -27,13 +27,9 @@ Public Class frmFilterManage
             PopulateFilterList()
 
             ' Save reads the grid's current filter, so it stays disabled while no filter is set.
-            If mGrid.RootTable.FilterCondition Is Nothing Then
-                UiBtnSave.Enabled = False
-            End If
+            UiBtnSave.Enabled = Not mGrid.RootTable.FilterCondition Is Nothing
 
-            If mGrid.RootTable.FilterCondition Is Nothing Then
-                uiBtnClear.Enabled = False
-            End If
+            uiBtnClear.Enabled = Not mGrid.RootTable.FilterCondition Is Nothing
 
             ' Remove and Run need at least one stored filter to act on.
             UiBtnDelete.Enabled = Not (FilterNames.Count = 0)
@@ -66,7 +62,7 @@ Public Class frmFilterManage
 
     Private Sub UiBtnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UiBtnSave.Click
         Try
-            Dim ocl As New frmDataEntryTextBox
+            Using ocl As New frmDataEntryTextBox
             ocl.label1.Text = "Enter filter name:"
             If ocl.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim gf As New Janus.Windows.GridEX.GridEXStoredFilter
@@ -80,6 +76,7 @@ Public Class frmFilterManage
 
                 UpdateUI()
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "usrFilterGridEx:UiBtnSave_Click")
@@ -106,7 +103,11 @@ Public Class frmFilterManage
     Private Sub UiBtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UiBtnSelect.Click
         Try
             ' This assigns the stored condition object itself, not a copy.
-            If Not (ListBoxFilters.SelectedItem Is Nothing) Then mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+            If Not (ListBoxFilters.SelectedItem Is Nothing) Then
+                mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+                UiBtnSave.Enabled = True
+                uiBtnClear.Enabled = True
+            End If
         Catch ex As Exception
             LogError.Write(ex, "UiBtnSelect_Click")
         End Try
@@ -114,7 +115,11 @@ Public Class frmFilterManage
 
     Private Sub ListBoxFilters_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles ListBoxFilters.DoubleClick
         Try
-            If Not (ListBoxFilters.SelectedItem Is Nothing) Then mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+            If Not (ListBoxFilters.SelectedItem Is Nothing) Then
+                mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+                UiBtnSave.Enabled = True
+                uiBtnClear.Enabled = True
+            End If
         Catch ex As Exception
             LogError.Write(ex, "ListBoxFilters_DoubleClick")
         End Try

@@ -17,8 +17,8 @@ Public Class frmFilterManage
     Public Sub UpdateUI()
         Try
             PopulateFilterList()
-            If Me.mGrid.RootTable.FilterCondition Is Nothing Then Me.UiBtnSave.Enabled = False
-            If Me.mGrid.RootTable.FilterCondition Is Nothing Then Me.uiBtnClear.Enabled = False
+            Me.UiBtnSave.Enabled = Me.mGrid.RootTable.FilterCondition IsNot Nothing
+            Me.uiBtnClear.Enabled = Me.mGrid.RootTable.FilterCondition IsNot Nothing
             Me.UiBtnDelete.Enabled = (Not Me.FilterNames.Count = 0)
             Me.UiBtnSelect.Enabled = (Not Me.FilterNames.Count = 0)
 
@@ -52,7 +52,7 @@ Public Class frmFilterManage
 
     Private Sub UiBtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSave.Click
         Try
-            Dim Box As New frmDataEntryTextBox
+            Using Box As New frmDataEntryTextBox
             Box.label1.Text = "Enter filter name:"
             If Box.ShowDialog = DialogResult.OK Then
                 Dim FilterServ As New GridEXStoredFilter
@@ -65,6 +65,7 @@ Public Class frmFilterManage
                 Me.mGrid.RootTable.StoredFilters.Add(FilterServ)
                 UpdateUI()
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "usrFilterGridEx:UiBtnSave_Click")
         End Try
@@ -93,6 +94,8 @@ Public Class frmFilterManage
             If Me.ListBoxFilters.SelectedItem IsNot Nothing Then
                 ' Run is also the AcceptButton, so Enter does the same; the form stays open.
                 mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+                Me.UiBtnSave.Enabled = True
+                Me.uiBtnClear.Enabled = True
             End If
 
         Catch ex As Exception
@@ -104,6 +107,8 @@ Public Class frmFilterManage
         Try
             If Me.ListBoxFilters.SelectedItem IsNot Nothing Then
                 mGrid.RootTable.FilterCondition = CType(ListBoxFilters.SelectedItem.Value, GridEXStoredFilter).FilterCondition
+                Me.UiBtnSave.Enabled = True
+                Me.uiBtnClear.Enabled = True
             End If
         Catch ex As Exception
             LogError.Write(ex, "ListBoxFilters_DoubleClick")
