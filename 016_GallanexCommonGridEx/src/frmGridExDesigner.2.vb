@@ -359,9 +359,10 @@ Partial Public Class frmGridExDesigner
         Try
             ' The advanced styles form receives the same grid object, so its changes apply
             ' directly to the grid being designed.
-            Dim oFrmAdvancedStyles As New frmFormatStylesAdvanced
-            oFrmAdvancedStyles.Grid = m_Grid
-            oFrmAdvancedStyles.ShowDialog()
+            Using oFrmAdvancedStyles As New frmFormatStylesAdvanced
+                oFrmAdvancedStyles.Grid = m_Grid
+                oFrmAdvancedStyles.ShowDialog()
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
