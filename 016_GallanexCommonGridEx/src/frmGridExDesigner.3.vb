@@ -559,8 +559,9 @@ Partial Public Class frmGridExDesigner
         uiBtnSave.Enabled = True
     End Sub
     Private Sub UiCboDisplayParent_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles UiCboDisplayParent.SelectedIndexChanged
-        ' Unlike the checkbox handlers, no save runs first, so the lists are rebuilt from the
-        ' grid's current column state.
+        ' As in the checkbox handlers, save first so the lists are rebuilt from the grid's
+        ' current column state including pending changes.
+        SaveSelectedFields()
         Me.PopulateListsSQL()
         uiBtnSave.Enabled = True
     End Sub
@@ -584,7 +585,8 @@ Partial Public Class frmGridExDesigner
 
     Private Sub UiBtnColumnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnColumnNew.Click
         Try
-            ' Same as the edit button, but without saving the lists to the grid first.
+            ' Same as the edit button, including saving the lists to the grid first.
+            SaveSelectedFields()
             If Not lbVisible.SelectedIndex = -1 Then
 
                 Dim mSelectedIndex As Integer = lbVisible.SelectedIndex
