@@ -18,6 +18,7 @@ Public Class frmPrintPreviewSchedule
         Try
             Me.Text = "Print Preview "
             mOwnerForm = ownerForm
+            SchedulePrintDocument = printDocument
             Dim combo As Janus.Windows.EditControls.UIComboBox = printPreviewCommands.Commands("cmdFittoPage").GetUIComboBox
             combo.ComboStyle = Janus.Windows.EditControls.ComboStyle.DropDownList
             combo.Items.Add("Columns fit to page")
@@ -114,10 +115,11 @@ Public Class frmPrintPreviewSchedule
                         Me.Cursor = Cursors.WaitCursor
                         Dim ps As New frmPageSetup()
                         ps.schedulePrintDocument = SchedulePrintDocument
-                        ' Schedule is only set by the three-argument Show, so this case and the
-                        ' Previous and Next cases rely on that overload.
-                        ps.currentView = Schedule.View
+                        ' Schedule is only set by the three-argument Show, so the view is passed
+                        ' only when that overload was used.
+                        If Schedule IsNot Nothing Then ps.currentView = Schedule.View
                         ps.ShowDialog()
+                        ps.Dispose()
                         ' The preview is rebuilt however the setup dialog was closed.
                         Me.PrintPreviewControl1.InvalidatePreview()
                         Me.Cursor = Cursors.Default
@@ -186,11 +188,15 @@ Public Class frmPrintPreviewSchedule
             Case rbPreviousPage.Key
                 ' Moving the schedule's range changes what is printed, so the preview is rebuilt
                 ' to match.
-                Schedule.MovePrevious()
-                Me.PrintPreviewControl1.InvalidatePreview()
+                If Schedule IsNot Nothing Then
+                    Schedule.MovePrevious()
+                    Me.PrintPreviewControl1.InvalidatePreview()
+                End If
             Case rbnNextPage.Key
-                Schedule.MoveNext()
-                Me.PrintPreviewControl1.InvalidatePreview()
+                If Schedule IsNot Nothing Then
+                    Schedule.MoveNext()
+                    Me.PrintPreviewControl1.InvalidatePreview()
+                End If
             Case rbnZoom.Key
                 Zoom()
             Case "cmdZoom100"

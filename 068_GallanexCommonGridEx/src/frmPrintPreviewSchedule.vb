@@ -45,13 +45,14 @@ Public Class frmPrintPreviewSchedule
     End Sub
 
     ''' <summary>
-    ''' This overload never sets Schedule or SchedulePrintDocument and never wires the name box to
-    ''' the header. Page setup, Previous/Next and renaming depend on the other overload.
+    ''' This overload never sets Schedule and never wires the name box to the header. Previous/Next
+    ''' and renaming depend on the other overload.
     ''' </summary>
     Public Overloads Sub Show(printDocument As Janus.Windows.Schedule.SchedulePrintDocument, ownerForm As Form)
         Try
             Me.Text = "Print Preview "
             mOwnerForm = ownerForm
+            SchedulePrintDocument = printDocument
 
             Dim combo As Janus.Windows.EditControls.UIComboBox = printPreviewCommands.Commands("cmdFittoPage").GetUIComboBox
 
@@ -174,11 +175,13 @@ Public Class frmPrintPreviewSchedule
 
                     Dim form As New frmPageSetup
                     form.schedulePrintDocument = SchedulePrintDocument
-                    ' Needs Schedule, so this only works after the schedule overload of Show.
-                    form.currentView = Schedule.View
+                    ' Schedule is set only by the schedule overload of Show, so the view is passed
+                    ' only when that overload was used.
+                    If Schedule IsNot Nothing Then form.currentView = Schedule.View
 
 
                     form.ShowDialog()
+                    form.Dispose()
                     ' Page setup may change the document's settings, so the pages are rendered
                     ' again.
                     Me.PrintPreviewControl1.InvalidatePreview()
@@ -248,13 +251,17 @@ Public Class frmPrintPreviewSchedule
 
             Case Me.rbPreviousPage.Key
                 ' Moves the schedule to the previous period and redraws the preview for it.
-                Me.Schedule.MovePrevious()
-                PrintPreviewControl1.InvalidatePreview()
+                If Me.Schedule IsNot Nothing Then
+                    Me.Schedule.MovePrevious()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
 
             Case Me.rbnNextPage.Key
                 ' Moves the schedule to the next period and redraws the preview for it.
-                Me.Schedule.MoveNext()
-                PrintPreviewControl1.InvalidatePreview()
+                If Me.Schedule IsNot Nothing Then
+                    Me.Schedule.MoveNext()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
 
             Case Me.rbnZoom.Key
                 Zoom()
