@@ -221,7 +221,7 @@ Public Class frmSelectColumns
             ' With refresh True the available list is re-sorted, so the returned column lands in
             ' its sorted place.
             AddAvailableField(column, True)
-            lbAvail.SelectedIndex = lbAvail.Items.Count - 1
+            lbAvail.SelectedIndex = mAvailableFields.IndexOf(column)
             If i < lbVisible.Items.Count Then
                 lbVisible.SelectedIndex = i
             Else

@@ -238,7 +238,7 @@ Partial Public Class frmSelectColumns
         mVisibleFields.Remove(column)
         FillVisibleList()
         AddAvailableField(column, True)
-        lbAvail.SelectedIndex = lbAvail.Items.Count - 1
+        lbAvail.SelectedItem = GetColumnFriendlyName(column)
         If index < lbVisible.Items.Count Then
             lbVisible.SelectedIndex = index
         Else
