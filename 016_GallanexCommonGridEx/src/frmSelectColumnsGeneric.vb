@@ -254,7 +254,7 @@ Public Class frmSelectColumnsGeneric
         AddHandler Me.chkShowContact.CheckedChanged, AddressOf Me.chkShowContact_CheckedChanged
         AddHandler Me.chkShowCompany.CheckedChanged, AddressOf Me.chkShowCompany_CheckedChanged
         AddHandler Me.chkShowGroup.CheckedChanged, AddressOf Me.chkShowGroup_CheckedChanged
-        AddHandler Me.chkShowOpportunity.CheckedChanged, AddressOf Me.chkShowGroup_CheckedChanged
+        AddHandler Me.chkShowOpportunity.CheckedChanged, AddressOf Me.chkShowOpportunity_CheckedChanged
         AddHandler Me.chkShowParent.CheckedChanged, AddressOf Me.chkShowParent_CheckedChanged
         AddHandler Me.chkShowChild.CheckedChanged, AddressOf Me.chkShowChild_CheckedChanged
 
@@ -883,6 +883,13 @@ Public Class frmSelectColumnsGeneric
         Me.SaveSelectedFields()
         Me.PopulateListsSQL(False)
     End Sub
+    Private Sub chkShowOpportunity_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Me.chkShowOpportunity.Checked Then
+            Me.chkShowTableNames.Checked = True
+        End If
+        Me.SaveSelectedFields()
+        Me.PopulateListsSQL(False)
+    End Sub
 
 
     ''' <summary>
@@ -910,15 +917,17 @@ Public Class frmSelectColumnsGeneric
         Me.uiBtnSave.Enabled = True
     End Sub
     ''' <summary>
-    ''' Rebuilds the lists from the grid's current column state without calling SaveSelectedFields
-    ''' first, then marks the layout as changed.
+    ''' Saves the lists to the grid, rebuilds them from the grid's column state, then marks the
+    ''' layout as changed.
     ''' </summary>
     Private Sub UiCboDisplayParent_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiCboDisplayParent.SelectedIndexChanged
+        Me.SaveSelectedFields()
         Me.PopulateListsSQL(False)
         Me.uiBtnSave.Enabled = True
     End Sub
 
     Private Sub UiCboDisplayChildren_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiCboDisplayChildren.SelectedIndexChanged
+        Me.SaveSelectedFields()
         Me.PopulateListsSQL(False)
         Me.uiBtnSave.Enabled = True
     End Sub

@@ -213,7 +213,7 @@ Public Class frmSelectColumnsGeneric
         AddHandler chkShowContact.CheckedChanged, AddressOf chkShowContact_CheckedChanged
         AddHandler chkShowCompany.CheckedChanged, AddressOf chkShowCompany_CheckedChanged
         AddHandler chkShowGroup.CheckedChanged, AddressOf chkShowGroup_CheckedChanged
-        AddHandler chkShowOpportunity.CheckedChanged, AddressOf chkShowGroup_CheckedChanged
+        AddHandler chkShowOpportunity.CheckedChanged, AddressOf chkShowOpportunity_CheckedChanged
         AddHandler chkShowParent.CheckedChanged, AddressOf chkShowParent_CheckedChanged
         AddHandler chkShowChild.CheckedChanged, AddressOf chkShowChild_CheckedChanged
     End Sub
@@ -812,6 +812,13 @@ Public Class frmSelectColumnsGeneric
         SaveSelectedFields()
         Me.PopulateListsSQL(False)
     End Sub
+    Private Sub chkShowOpportunity_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If chkShowOpportunity.Checked = True Then
+            chkShowTableNames.Checked = True
+        End If
+        SaveSelectedFields()
+        Me.PopulateListsSQL(False)
+    End Sub
 
     ''' <summary>
     ''' When nothing is selected, index 0 ("(none)") is chosen. Setting it raises
@@ -838,10 +845,12 @@ Public Class frmSelectColumnsGeneric
         uiBtnSave.Enabled = True
     End Sub
     Private Sub UiCboDisplayParent_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UiCboDisplayParent.SelectedIndexChanged
+        SaveSelectedFields()
         Me.PopulateListsSQL(False)
         uiBtnSave.Enabled = True
     End Sub
     Private Sub UiCboDisplayChildren_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UiCboDisplayChildren.SelectedIndexChanged
+        SaveSelectedFields()
         Me.PopulateListsSQL(False)
         uiBtnSave.Enabled = True
     End Sub

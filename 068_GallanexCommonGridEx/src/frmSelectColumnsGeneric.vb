@@ -194,7 +194,7 @@ Public Class frmSelectColumnsGeneric
         AddHandler chkShowContact.CheckedChanged, AddressOf chkShowContact_CheckedChanged
         AddHandler chkShowCompany.CheckedChanged, AddressOf chkShowCompany_CheckedChanged
         AddHandler chkShowGroup.CheckedChanged, AddressOf chkShowGroup_CheckedChanged
-        AddHandler chkShowOpportunity.CheckedChanged, AddressOf chkShowGroup_CheckedChanged
+        AddHandler chkShowOpportunity.CheckedChanged, AddressOf chkShowOpportunity_CheckedChanged
         AddHandler chkShowParent.CheckedChanged, AddressOf chkShowParent_CheckedChanged
         AddHandler chkShowChild.CheckedChanged, AddressOf chkShowChild_CheckedChanged
 
@@ -812,6 +812,16 @@ Public Class frmSelectColumnsGeneric
 
     End Sub
 
+    Private Sub chkShowOpportunity_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        If chkShowOpportunity.Checked Then
+            Me.chkShowTableNames.Checked = True
+        End If
+        Me.SaveSelectedFields()
+        Me.PopulateListsSQL(False)
+
+    End Sub
+
 
     Private Sub chkShowParent_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -840,15 +850,17 @@ Public Class frmSelectColumnsGeneric
 
     ''' <summary>
     ''' This is wired through Handles, so it also runs during construction, e.g. when
-    ''' PopulateEntities selects a child entry, and when chkShowParent picks index 0. It rebuilds
-    ''' the lists without calling SaveSelectedFields first.
+    ''' PopulateEntities selects a child entry, and when chkShowParent picks index 0. It saves the
+    ''' lists to the grid, then rebuilds them.
     ''' </summary>
     Private Sub UiCboDisplayParent_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiCboDisplayParent.SelectedIndexChanged
+        Me.SaveSelectedFields()
         Me.PopulateListsSQL(False)
         Me.uiBtnSave.Enabled = True
     End Sub
 
     Private Sub UiCboDisplayChildren_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiCboDisplayChildren.SelectedIndexChanged
+        Me.SaveSelectedFields()
         Me.PopulateListsSQL(False)
         Me.uiBtnSave.Enabled = True
     End Sub
