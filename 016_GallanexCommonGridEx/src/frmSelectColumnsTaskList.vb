@@ -108,8 +108,8 @@ Public Class frmSelectColumnsTaskList
         Try
 
             ' The contact sort-order choices are filled only when calendar preferences are
-            ' present.
-            If Not PreferencesCVP Is Nothing Then
+            ' present, and only once so that reruns keep the list and its selection.
+            If Not PreferencesCVP Is Nothing AndAlso cmbContactsSortOrder.Items.Count = 0 Then
                 For Each cfd As ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors
 
                     Dim ofs = New ObjectNamed(cfd, cfd.DisplayName)
@@ -570,7 +570,7 @@ Public Class frmSelectColumnsTaskList
             ' events. Rebinding is what makes the ListBox show in-place edits to mAvailableFields.
             lbAvail.DataSource = Nothing
             If Not mAvailableFields Is Nothing Then
-                If lbAvail.Sorted = False Then lbAvail.Sorted = True
+                If lbAvail.Sorted = True Then lbAvail.Sorted = False
                 Dim sort As New Sorting.ColumnKeySort(System.Globalization.CultureInfo.InvariantCulture.CompareInfo, System.Globalization.CompareOptions.StringSort)
                 ' The available list is sorted before binding so that list indices match
                 ' mAvailableFields.

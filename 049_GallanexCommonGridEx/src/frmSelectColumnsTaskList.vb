@@ -119,9 +119,10 @@ Public Class frmSelectColumnsTaskList
         Dim column As GridEXColumn
         Dim colIdx As Integer
         Try
-            ' The contact sort-order choices are only loaded when calendar preferences exist. Each
-            ' entry pairs a contact field descriptor with its display name.
-            If Not PreferencesCVP Is Nothing Then
+            ' The contact sort-order choices are only loaded when calendar preferences exist, and
+            ' only once so that reruns keep the list and its selection. Each entry pairs a contact
+            ' field descriptor with its display name.
+            If Not PreferencesCVP Is Nothing AndAlso cmbContactsSortOrder.Items.Count = 0 Then
                 For Each contactField As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors()
                     Dim lstObj = New Gallanex.Common.Classes.Objects.ObjectNamed(contactField, contactField.DisplayName)
                     cmbContactsSortOrder.Items.Add(lstObj)
@@ -587,7 +588,7 @@ Public Class frmSelectColumnsTaskList
 
             lbAvail.DataSource = Nothing
             If Not mAvailableFields Is Nothing Then
-                If Not lbAvail.Sorted Then lbAvail.Sorted = True
+                If lbAvail.Sorted Then lbAvail.Sorted = False
                 Dim oSort As New Sorting.ColumnKeySort(System.Globalization.CultureInfo.InvariantCulture.CompareInfo, System.Globalization.CompareOptions.StringSort)
                 ' Sorts the list itself, not just the view, so lbAvail indexes stay equal to
                 ' mAvailableFields indexes.

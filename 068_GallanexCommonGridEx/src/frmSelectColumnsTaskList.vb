@@ -120,9 +120,10 @@ Public Class frmSelectColumnsTaskList
     Public Sub PopulateListsSQL()
         Try
 
-            ' The contact sort list is filled only when preferences exist. SaveSelectedFields
-            ' reads it under the same condition.
-            If Me.PreferencesCVP IsNot Nothing Then
+            ' The contact sort list is filled only when preferences exist, and only once so that
+            ' reruns keep the list and its selection. SaveSelectedFields reads it under the same
+            ' condition.
+            If Me.PreferencesCVP IsNot Nothing AndAlso Me.cmbContactsSortOrder.Items.Count = 0 Then
 
                 Dim list As ContactFieldDescriptor() = Me.HostFramework.Contacts.GetContactFieldDescriptors
                 For Each descriptor As ContactFieldDescriptor In list
@@ -595,8 +596,8 @@ Public Class frmSelectColumnsTaskList
                 ' ListBox re-read the list after it has been changed.
                 .DataSource = Nothing
                 If mAvailableFields IsNot Nothing Then
-                    If .Sorted = False Then
-                        .Sorted = True
+                    If .Sorted = True Then
+                        .Sorted = False
                     End If
                     Dim comparer As Sorting.ColumnKeySort
                     comparer = New Sorting.ColumnKeySort( _
