@@ -64,23 +64,24 @@ Public Class frmSort
                 Dim sortKey As GridEXSortKey
 
                 ' Slots are filled in order so each earlier slot's handler has already enabled
-                ' the next one before it is set.
+                ' the next one before it is set. A slot is set only when the slot before it
+                ' holds a column.
                 If .Count >= 1 Then
                     sortKey = .Item(0)
                     SetSortKey(sortKey.Column, sortKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, cboColumn0, optAscending0, optDescending0)
                 End If
 
-                If .Count >= 2 Then
+                If .Count >= 2 AndAlso cboColumn0.SelectedIndex > 0 Then
                     sortKey = .Item(1)
                     SetSortKey(sortKey.Column, sortKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, cboColumn1, optAscending1, optDescending1)
                 End If
 
-                If .Count >= 3 Then
+                If .Count >= 3 AndAlso cboColumn1.SelectedIndex > 0 Then
                     sortKey = .Item(2)
                     SetSortKey(sortKey.Column, sortKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, cboColumn2, optAscending2, optDescending2)
                 End If
 
-                If .Count >= 4 Then
+                If .Count >= 4 AndAlso cboColumn2.SelectedIndex > 0 Then
                     sortKey = .Item(3)
                     SetSortKey(sortKey.Column, sortKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, cboColumn3, optAscending3, optDescending3)
                 End If
