@@ -63,6 +63,9 @@ Public Class frmConvert
       If (Me.HostFramework Is Nothing) Then Exit Sub
       If Not (Me.HostFramework.IsLoggedOn) Then Exit Sub
 
+      ' The dialog stays disabled while the run is in progress.
+      Me.Enabled = False
+
       ' A new progress form is built for each run, so values left over from an earlier run do not
       ' carry into this one.
       Me.oProgressBarDual = New frmProgressBarDualwithTitle()
@@ -116,6 +119,9 @@ Public Class frmConvert
 
     Catch ex As Exception
       LogError.Write(ex, "ConvertTables")
+    Finally
+      Me.Enabled = True
+      Me.oProgressBarDual.Dispose()
     End Try
 
   End Sub
@@ -172,8 +178,8 @@ Public Class frmConvert
             ' Records whose link field is null are skipped in both modes.
             If (objPValue Is Nothing = False) Then
               ' Index 0 ("Convert all") updates every record with a non-null link value; index 1
-              ' updates only records whose link value equals an empty string.
-              Dim blnNewVals As Boolean = CBool(cboOverwrite.SelectedIndex = 0 Or objPValue = String.Empty)
+              ' updates only records whose parent entity ID is still empty.
+              Dim blnNewVals As Boolean = CBool(cboOverwrite.SelectedIndex = 0 OrElse String.IsNullOrEmpty(Convert.ToString(fdParentEntityID.GetValue(sub1))))
               If (blnNewVals = True) Then
                 fdParentEntityID.SetValue(sub1, objPValue.ToString)
                 fdParentEntityName.SetValue(sub1, ParentTable)
