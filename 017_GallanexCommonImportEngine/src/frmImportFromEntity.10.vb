@@ -28,6 +28,8 @@ Partial Public Class frmImportFromEntity
         ' errors were counted.
         If e.Cancelled Then
             MessageBox.Show("Import canceled.")
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Import failed: " & e.Error.Message)
         ElseIf gIntErrors > 0 Then
             If MessageBox.Show("ERRORS: There were data issues during the import." & ControlChars.Cr & ControlChars.Cr & _
                                        " Do you want to view the report?", "Import Tool", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
