@@ -74,10 +74,10 @@ Partial Public Class frmImportFromEntity
 					' case) add an entry to the key list.
 					If dr.Item(2) IsNot DBNull.Value Then
 						If dr.Item(2).ToString().ToUpper = Boolean.TrueString.ToUpper Then
-							If dr.Item(2).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
+							If dr.Item(1).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
 								lName.Add((gStrTableName + "ID").ToUpper)
 							Else
-								lName.Add(Contacts.GetContactFieldDescriptorByANY(CStr(dr.Item(2)), gHostFramework))
+								lName.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(1).ToString(), gEntityManager))
 							End If
 						End If
 					End If
@@ -87,6 +87,7 @@ Partial Public Class frmImportFromEntity
 				' Without one, existing records cannot be matched.
 				If lName.Count = 0 And Me.cboChildRecordMerge.SelectedIndex <> 0 Then
 					MessageBox.Show("Please select a 'key' field for the " + gStrTableName + " table.", "import ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+					Call UnlockMappingControls()
 					Exit Sub
 				End If
 
@@ -115,10 +116,10 @@ Partial Public Class frmImportFromEntity
 				For Each dr As DataRow In dsMapping.Tables(0).Rows
 					If dr.Item(2) IsNot DBNull.Value Then
 						If dr.Item(2).ToString().ToUpper = Boolean.TrueString.ToUpper Then
-							If dr.Item(2).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
+							If dr.Item(1).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
 								lName.Add((gStrTableName + "ID").ToUpper)
 							Else
-								lName.Add(Contacts.GetContactFieldDescriptorByANY(CStr(dr.Item(2)), gHostFramework))
+								lName.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(1).ToString(), gEntityManager))
 							End If
 						End If
 					End If
@@ -126,6 +127,7 @@ Partial Public Class frmImportFromEntity
 
 				If lName.Count = 0 And Me.cboChildRecordMerge.SelectedIndex <> 0 Then
 					MessageBox.Show("Please select a 'key' field for the " + gStrTableName + " table.", "import ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+					Call UnlockMappingControls()
 					Exit Sub
 				End If
 
@@ -149,10 +151,10 @@ Partial Public Class frmImportFromEntity
 				For Each dr As DataRow In dsMapping.Tables(0).Rows
 					If dr.Item(2) IsNot DBNull.Value Then
 						If dr.Item(2).ToString().ToUpper = Boolean.TrueString.ToUpper Then
-							If dr.Item(2).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
+							If dr.Item(1).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
 								lName.Add((gStrTableName + "ID").ToUpper)
 							Else
-								lName.Add(Contacts.GetContactFieldDescriptorByANY(CStr(dr.Item(2)), gHostFramework))
+								lName.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(1).ToString(), gEntityManager))
 							End If
 						End If
 					End If
@@ -160,6 +162,7 @@ Partial Public Class frmImportFromEntity
 
 				If lName.Count = 0 And Me.cboChildRecordMerge.SelectedIndex <> 0 Then
 					MessageBox.Show("Please select a 'key' field for the " + gStrTableName + " table.", "import ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+					Call UnlockMappingControls()
 					Exit Sub
 				End If
 
@@ -183,10 +186,10 @@ Partial Public Class frmImportFromEntity
 				For Each dr As DataRow In dsMapping.Tables(0).Rows
 					If dr.Item(2) IsNot DBNull.Value Then
 						If dr.Item(2).ToString().ToUpper = Boolean.TrueString.ToUpper Then
-							If dr.Item(2).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
+							If dr.Item(1).ToString().ToUpper = (gStrTableName + "ID").ToUpper Then
 								lName.Add((gStrTableName + "ID").ToUpper)
 							Else
-								lName.Add(Contacts.GetContactFieldDescriptorByANY(CStr(dr.Item(2)), gHostFramework))
+								lName.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(1).ToString(), gEntityManager))
 							End If
 						End If
 					End If
@@ -194,6 +197,7 @@ Partial Public Class frmImportFromEntity
 
 				If lName.Count = 0 And Me.cboChildRecordMerge.SelectedIndex <> 0 Then
 					MessageBox.Show("Please select a 'key' field for the " + gStrTableName + " table.", "import ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+					Call UnlockMappingControls()
 					Exit Sub
 				End If
 
@@ -226,11 +230,23 @@ Partial Public Class frmImportFromEntity
 		Me.Close()
 	End Sub
 
+	Private Sub UnlockMappingControls()
+		Me.btnCancel.Visible = False
+		Me.cboChildRecordMerge.Enabled = True
+		Me.cboSheetNames.Enabled = True
+		Me.chkHeader.Enabled = True
+		Me.btnImportMapping.Enabled = True
+		Me.btnSaveMapping.Enabled = True
+		Me.btnResetMapping.Enabled = True
+		Me.btnImport.Enabled = True
+	End Sub
+
 #Region "Mapping"
 
 	Private Sub btnResetMapping_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetMapping.Click
 		Try
 			Call Me.DataGridColumns()
+			Call Me.FillDataGridView()
 		Catch ex As Exception
 			If LogFile Then Log("--------------ERROR----------------------------------------------------")
 			If LogFile Then Log(ex.Message)
@@ -249,8 +265,8 @@ Partial Public Class frmImportFromEntity
 			dlgLoadMaps.InitialDirectory = Me.gStrFolderPath
 			If dlgLoadMaps.ShowDialog() = DialogResult.OK Then
 				Try
-					' LoadMap logs and swallows its own errors, so the map name below is recorded
-					' even when the file could not be read.
+					' LoadMap logs and rethrows its errors, so the map name below is recorded
+					' only when the file was read.
 					Call LoadMap(dlgLoadMaps.FileName)
 					Me.gStrMapName = dlgLoadMaps.FileName
 				Catch ex As Exception
@@ -298,10 +314,10 @@ Partial Public Class frmImportFromEntity
 	''' </summary>
 	Private Sub LoadMap(ByVal strFileName As String)
 		Try
-			' Clears first so a loaded map replaces the grid rather than appending to it.
-			Me.DataGridView1.Rows.Clear()
 			Dim dsLoadMaps As New DataSet
 			dsLoadMaps.ReadXml(strFileName)
+			' Clears first so a loaded map replaces the grid rather than appending to it.
+			Me.DataGridView1.Rows.Clear()
 			For Each dr As DataRow In dsLoadMaps.Tables("ImportMapper").Rows
 				Dim NewRow As New DataGridViewRow
 				Dim lLabel As New DataGridViewTextBoxCell
@@ -350,6 +366,7 @@ Partial Public Class frmImportFromEntity
 
 			Dim strMessage As String = ex.ToString
 			LogError.Write(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+			Throw
 		End Try
 	End Sub
 
@@ -411,6 +428,7 @@ Partial Public Class frmImportFromEntity
 	Private Sub DataGridColumns()
 		Try
 			Me.DataGridView1.Rows.Clear()
+			Me.DataGridView1.Columns.Clear()
 			Dim gSheetColumn As New DataGridViewColumn
 			' The column templates come from the declared prototype cells, so new rows get the
 			' field list held by gDgvCboField.
