@@ -31,8 +31,14 @@ Partial Public Class frmImportFromEntity
             ' CreateObject starts a new Excel instance, so this needs Excel installed on the
             ' machine.
             Dim ThisApplication As Microsoft.Office.Interop.Excel.Application = CreateObject("Excel.Application")
-            Dim ThisWorkBook As Microsoft.Office.Interop.Excel.Workbook _
-                = ThisApplication.Workbooks.Open(strFileName)
+            Dim ThisWorkBook As Microsoft.Office.Interop.Excel.Workbook = Nothing
+            Try
+                ThisWorkBook = ThisApplication.Workbooks.Open(strFileName)
+            Catch
+                ThisApplication.Quit()
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(ThisApplication)
+                Throw
+            End Try
             If LogFile Then Log("End of Create Excel Object")
             If LogFile Then Log("this code gets the names off all the worksheets and adds them to the combobox")
             If LogFile Then Log("============================")
@@ -81,7 +87,7 @@ Partial Public Class frmImportFromEntity
                 Dim ds As New DataSet
                 Try
                     ' FileMode.Open requires the file to exist already.
-                    Using fs As New FileStream(strFilePath, FileMode.Open)
+                    Using fs As New FileStream(strFilePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                         ds.ReadXml(fs)
                     End Using
                     If LogFile Then Log("DataSet filled")
@@ -248,7 +254,7 @@ Partial Public Class frmImportFromEntity
             ' Blank header cells create no column, so later fields can shift into the wrong
             ' columns. A repeated header name makes Columns.Add throw, and the whole import
             ' then returns Nothing.
-            For Each r As String In rows(0).Split(New Char() {","c})
+            For Each r As String In rows(0).TrimEnd(New Char() {ControlChars.Cr}).Split(New Char() {","c})
                 If (r.Trim() <> "") Then dt.Columns.Add(New DataColumn(r))
             Next
             ' Marks the first line so the loop below skips it as data.
@@ -266,9 +272,9 @@ Partial Public Class frmImportFromEntity
                         Try
                             For i As Integer = 0 To dt.Columns.Count - 1
                                 intSafetyValve = i
-                                ' Once the remaining text is empty, Substring(0, 1) throws.
-                                ' The catch below then drops the entire row.
-                                If data.Substring(0, 1) = """" Then
+                                ' Once the remaining text is empty, the field is read as
+                                ' an empty unquoted value.
+                                If data.Length > 0 AndAlso data.Substring(0, 1) = """" Then
                                     Dim blnData As Boolean = True
                                     If blnData Then
                                         ' Quoted field: the value runs to the next quote, and
@@ -297,6 +303,7 @@ Partial Public Class frmImportFromEntity
                                         data = data.Substring(data.IndexOf(",") + 1, data.Length - (data.IndexOf(",") + 1))
                                     Else
                                         row(i) = data
+                                        data = ""
                                     End If
                                 End If
                             Next

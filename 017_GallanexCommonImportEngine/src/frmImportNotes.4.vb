@@ -195,7 +195,14 @@ Partial Public Class frmImportNotes
             ' one Excel version.
             objExcel = CreateObject("Excel.Application")
 
-            Dim objBook As Excel.Workbook = objExcel.Workbooks.Open(strFileName)
+            Dim objBook As Excel.Workbook = Nothing
+            Try
+                objBook = objExcel.Workbooks.Open(strFileName)
+            Catch
+                objExcel.Quit()
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcel)
+                Throw
+            End Try
 
             If Me.LogFile Then Me.Log("End of Create Excel Object")
             'this code gets the names off all the worksheets and adds them to the combobox

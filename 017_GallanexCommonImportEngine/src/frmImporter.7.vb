@@ -225,12 +225,14 @@ Partial Public Class frmImporter
                                     End If
                                 Else
                                     ' An unquoted field runs up to the next comma. With no comma
-                                    ' left, the rest of the line becomes the value.
+                                    ' left, the rest of the line becomes the value, and the columns
+                                    ' after it stay empty.
                                     If strInput.IndexOf(",") <> -1 Then
                                         newCSVRow(i) = strInput.Substring(0, strInput.IndexOf(","))
                                         strInput = strInput.Substring(strInput.IndexOf(",") + 1, strInput.Length - (strInput.IndexOf(",") + 1))
                                     Else
                                         newCSVRow(i) = strInput
+                                        strInput = ""
                                     End If
                                 End If
                             Next
