@@ -13,6 +13,7 @@ Partial Public Class frmImportFromEntity
 
     Private Sub bgwContact_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwContact.DoWork
         'do contacts
+        Dim debugImportedCount As Integer = 0
         Try
             Dim contactTable, mappingTable As System.Data.DataSet
             contactTable = New System.Data.DataSet
@@ -27,8 +28,6 @@ Partial Public Class frmImportFromEntity
             If LogFile Then Log("++++++++++++++++++++++++++++")
             If LogFile Then Log("Contact")
             If LogFile Then Log("++++++++++++++++++++++++++++")
-
-            Dim debugImportedCount As Integer = 0
 
             Dim dailyActivityBindingSource As New System.Windows.Forms.BindingSource
             Dim contactList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityList(Me.gEntityManager, Nothing, Nothing)
@@ -57,7 +56,7 @@ Partial Public Class frmImportFromEntity
                 Dim tempAL As New ArrayList
                 For Each row As System.Data.DataRow In mappingTable.Tables(0).Rows
                     ' Only mapping rows flagged "True" in column 2 feed the lookup values. A null
-                    ' cell adds an empty string, a blank non-null cell adds nothing, and tempAL is
+                    ' or blank cell adds an empty string, and tempAL is
                     ' later read by the position a field has in subEntityFields.
                     If Not row.Item(2) Is DBNull.Value Then ' only do non empty rows
                         If row.Item(2).ToString.ToUpper = "True".ToUpper Then
@@ -67,6 +66,8 @@ Partial Public Class frmImportFromEntity
                             If Not contactImport.Item(row.Item(0)) Is DBNull.Value Then
                                 If contactImport.Item(row.Item(0)).ToString.Trim <> "" Then
                                     tempAL.Add(contactImport.Item(row.Item(0).ToString).ToString)
+                                Else
+                                    tempAL.Add(String.Empty)
                                 End If
                             Else
                                 tempAL.Add(String.Empty)
@@ -81,11 +82,14 @@ Partial Public Class frmImportFromEntity
                 ' A "<table>ID" lookup field means the record is fetched by its GUID. Otherwise
                 ' the flagged values are matched against existing records.
                 If subEntityFields.Contains(gStrTableName & "ID") Then
-                    ' An ID that is not a valid GUID throws here. The outer handler catches it, so
-                    ' this row and every row after it are not imported, and gIntErrors is not
-                    ' updated.
-                    Dim subEntityGuid1 As Guid = New Guid(CType(tempAL(subEntityFields.IndexOf(gStrTableName & "ID")).ToString, String))
-                    entity = CustomSubEntity.GetCustomSubEntityByGuid(subEntityGuid1, Me.gEntityManager)
+                    ' An ID that is not a valid GUID leaves entity as Nothing, so a new record is
+                    ' created for this row.
+                    Try
+                        Dim subEntityGuid1 As Guid = New Guid(CType(tempAL(subEntityFields.IndexOf(gStrTableName & "ID")).ToString, String))
+                        entity = CustomSubEntity.GetCustomSubEntityByGuid(subEntityGuid1, Me.gEntityManager)
+                    Catch ex As FormatException
+                        entity = Nothing
+                    End Try
                 Else
                     entity = GetEntitybyCriteria(subEntityFields, tempAL, gEntityManager)
                 End If
@@ -362,11 +366,13 @@ Partial Public Class frmImportFromEntity
                     If LogFile Then Log("============================ImportRow For End")
 
                     Try
-                        ' A failed save is only logged. It is not counted as an error, and the
-                        ' next row is still processed.
+                        ' A failed save is counted as an error, and the next row is still
+                        ' processed.
                         entity.Update()
                     Catch ex As Exception
                         If LogFile Then Log(ex.Message)
+                        debugImportedCount += 1
+                        TrackError(debugImportedCount.ToString & ". Error: record not saved. reason: " & ex.Message & "Contact: " & enquiryContact.ID.ToString, False)
                     End Try
 
                 End If
@@ -380,7 +386,10 @@ Partial Public Class frmImportFromEntity
             gIntErrors = debugImportedCount
         Catch ex As Exception
             ' Any exception not caught per field or per save ends the whole import here. It is
-            ' recorded only when LogFile is set.
+            ' reported and counted as an error.
+            debugImportedCount += 1
+            TrackError(debugImportedCount.ToString & ". Error: import stopped. reason: " & ex.Message, False)
+            gIntErrors = debugImportedCount
             If LogFile Then Log("--------------ERROR---Import Contact Data------------------------------")
             If LogFile Then Log(ex.Message)
             If LogFile Then Log(ex.StackTrace)
