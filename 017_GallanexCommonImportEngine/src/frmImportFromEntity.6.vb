@@ -19,6 +19,8 @@ Partial Public Class frmImportFromEntity
         ' when gIntErrors is above zero.
         If e.Cancelled = True Then
             MessageBox.Show("Import canceled.")
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Import failed: " & e.Error.Message, "Import Tool")
         ElseIf gIntErrors > 0 Then
             If MessageBox.Show("ERRORS: There were data issues during the import." & vbCr & vbCr & " Do you want to view the report?", "Import Tool", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                 TrackError(Nothing, True)
