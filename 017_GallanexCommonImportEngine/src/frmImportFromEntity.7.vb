@@ -35,6 +35,7 @@ Partial Public Class frmImportFromEntity
     ''' </summary>
     Private Sub bgwCompany_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCompany.DoWork
 
+        Dim _intErrors As Integer = 0
         Try
             Dim ds As New DataSet
             Dim Mapping As New DataSet
@@ -52,7 +53,6 @@ Partial Public Class frmImportFromEntity
             If LogFile Then Log("company")
             If LogFile Then Log("++++++++++++++++++++++++++++")
             Dim myField As CustomEntityFieldDescriptor
-            Dim _intErrors As Integer = 0
             Dim myCompany As Company
             Dim bs As New BindingSource
             ' The BindingSource wraps the entity list so that AddNew creates a record of the
@@ -111,10 +111,14 @@ Partial Public Class frmImportFromEntity
                 If SubEntityFields.Contains(gStrTableName & "ID") Then
                     ' iCriteria holds key values in Mapping row order, and this indexes it by
                     ' the ID field's position in SubEntityFields, so both lists must list the
-                    ' key fields in the same order. A blank or malformed ID throws here, and
-                    ' the outer Catch then ends the import for all remaining rows.
-                    Dim id As New Guid(iCriteria(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
-                    mySubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(id, gEntityManager)
+                    ' key fields in the same order. A blank or malformed ID leaves mySubEntity
+                    ' as Nothing, so a new record is created for this row.
+                    Try
+                        Dim id As New Guid(iCriteria(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
+                        mySubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(id, gEntityManager)
+                    Catch ex As FormatException
+                        mySubEntity = Nothing
+                    End Try
                 Else
                     mySubEntity = GetEntitybyCriteria(SubEntityFields, iCriteria, gEntityManager)
 
@@ -438,11 +442,13 @@ Partial Public Class frmImportFromEntity
                     If LogFile Then Log("============================ImportRow For End")
 
                     Try
-                        ' A failed save is logged and not counted in _intErrors. The loop
+                        ' A failed save is logged and counted in _intErrors. The loop
                         ' moves on, so that row's values are lost.
                         mySubEntity.Update()
                     Catch ex As Exception
                         LogError.Write(ex, "Import company Data Line")
+                        _intErrors += 1
+                        TrackError(_intErrors.ToString & ". Error: row not saved: row " & interrow.ToString & " reason: " & ex.Message & "Company: " & myCompany.ID.ToString, False)
                     End Try
 
 
@@ -458,6 +464,9 @@ Partial Public Class frmImportFromEntity
             Next
             If LogFile Then Log("============================company For End")
         Catch ex As Exception
+            _intErrors += 1
+            gIntErrors = _intErrors
+            TrackError(_intErrors.ToString & ". Error: import stopped, remaining rows not imported. reason: " & ex.Message, False)
             If LogFile Then Log("--------------ERROR----------------------------------------------------")
             If LogFile Then Log(ex.Message)
             If LogFile Then Log(ex.StackTrace)
