@@ -32,6 +32,7 @@ Partial Public Class frmImportFromEntity
     ''' exception ends the whole import.
     ''' </summary>
     Private Sub bgwOpportunity_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwOpportunity.DoWork
+        Dim ErrorCount As Integer = 0
         Try
             Dim ImportedData As New DataSet
             Dim Mappings As New DataSet
@@ -44,7 +45,6 @@ Partial Public Class frmImportFromEntity
             If LogFile Then Log("++++++++++++++++++++++++++++")
             If LogFile Then Log("Opportunity")
             If LogFile Then Log("++++++++++++++++++++++++++++")
-            Dim ErrorCount As Integer = 0
             Dim EntityBindingSource As New BindingSource
             ' New records come from AddNew on this binding source, so they are created through
             ' this entity list.
@@ -57,7 +57,7 @@ Partial Public Class frmImportFromEntity
             For Each DataRow As System.Data.DataRow In ImportedData.Tables(0).Rows
                 ' Cancellation is checked only at the start of a row, so a row already in progress
                 ' is always finished and saved.
-                If bgwCompany.CancellationPending Then
+                If bgwOpportunity.CancellationPending Then
                     e.Cancel = True
                     Exit For
                 End If
@@ -88,12 +88,16 @@ Partial Public Class frmImportFromEntity
                 Next
                 Dim oCustomEntity As CustomSubEntityGallanex = Nothing
                 ' When the key fields include the table name plus "ID" (table "Projects" gives
-                ' "ProjectsID"), the record is found by GUID. An empty or non-GUID cell makes New
-                ' Guid throw into the outer Catch, which stops all remaining rows.
+                ' "ProjectsID"), the record is found by GUID. An empty or non-GUID cell leaves
+                ' oCustomEntity as Nothing, so a new record is created for this row.
                 If EntityFields.Contains(gStrTableName & "ID") Then
                     If LogFile Then Log("============================Get new entity row")
-                    Dim key As Guid = New Guid(alRowData(EntityFields.IndexOf(gStrTableName & "ID")).ToString)
-                    oCustomEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(key, gEntityManager)
+                    Try
+                        Dim key As Guid = New Guid(alRowData(EntityFields.IndexOf(gStrTableName & "ID")).ToString)
+                        oCustomEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(key, gEntityManager)
+                    Catch ex As FormatException
+                        oCustomEntity = Nothing
+                    End Try
                 Else
                     If LogFile Then Log("============================Get entity row")
                     ' Without an ID key, the record is matched on the collected key values
@@ -336,7 +340,7 @@ Partial Public Class frmImportFromEntity
                         End If
                     Next
                     If LogFile Then Log("============================ImportRow For End")
-                    ' A failed save goes to LogError only. It is not added to ErrorCount, and the
+                    ' A failed save goes to LogError and is added to ErrorCount, and the
                     ' import moves on to the next row.
                     Try
                         oCustomEntity.Update()
@@ -344,6 +348,8 @@ Partial Public Class frmImportFromEntity
                     Catch ex As Exception
 
                         LogError.Write(ex, "Import Opportunity Data Line")
+                        ErrorCount = ErrorCount + 1
+                        TrackError(ErrorCount.ToString() & ". Error: record not saved. reason: " & ex.Message & "Opportunity: " & EntityRevised.ID.ToString(), False)
                     End Try
                 End If
                 EndTime = Now()
@@ -351,11 +357,14 @@ Partial Public Class frmImportFromEntity
             Next
             If LogFile Then Log("============================Opportunity For End")
             ' Reached after the loop ends normally or is cancelled. If the outer Catch runs,
-            ' gIntErrors keeps its earlier value.
+            ' it sets gIntErrors.
             gIntErrors = ErrorCount
         Catch ex As Exception
-            ' Errors here are only visible when LogFile is set. Otherwise the import simply stops
-            ' with nothing reported.
+            ' An error here stops the import; it is reported and counted, and the details below
+            ' need LogFile.
+            ErrorCount = ErrorCount + 1
+            TrackError(ErrorCount.ToString() & ". Error: import stopped. reason: " & ex.Message, False)
+            gIntErrors = ErrorCount
             If LogFile Then Log("--------------ERROR----------------------------------------------------")
             If LogFile Then Log(ex.Message)
             If LogFile Then Log(ex.StackTrace)

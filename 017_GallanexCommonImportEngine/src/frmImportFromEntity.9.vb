@@ -26,9 +26,10 @@ Partial Public Class frmImportFromEntity
     ''' values, creates it if missing, writes the mapped fields, then saves it.
     ''' </summary>
     Private Sub bgwGroup_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGroup.DoWork
+        Dim i As Integer
+
         Try
 
-            Dim i As Integer
             Dim intCount As Integer
 
             Dim objImportedData As New DataSet
@@ -76,7 +77,7 @@ Partial Public Class frmImportFromEntity
             If LogFile = True Then Log("============================DataRow For")
 
             For Each rowData As DataRow In objImportedData.Tables.Item(0).Rows
-                If Me.bgwCompany.CancellationPending Then
+                If Me.bgwGroup.CancellationPending Then
                     e.Cancel = True
                     Exit For
                 Else
@@ -133,10 +134,13 @@ Partial Public Class frmImportFromEntity
                         If LogFile = True Then Log("============================Get new entity row")
 
                         ' The key value for the ID field must be a GUID string. An empty or
-                        ' malformed value makes New Guid throw, and only the outer handler catches
-                        ' it, so no later row is imported.
-                        Dim objGuid As New Guid(objGroupList.Item(objSelectedFields.IndexOf(gStrTableName & "ID")).ToString)
-                        objSub = CustomSubEntity.GetCustomSubEntityByGuid(objGuid, Me.gEntityManager)
+                        ' malformed value leaves objSub as Nothing, so a new record is created.
+                        Try
+                            Dim objGuid As New Guid(objGroupList.Item(objSelectedFields.IndexOf(gStrTableName & "ID")).ToString)
+                            objSub = CustomSubEntity.GetCustomSubEntityByGuid(objGuid, Me.gEntityManager)
+                        Catch ex As FormatException
+                            objSub = Nothing
+                        End Try
                     Else
                         If LogFile = True Then Log("============================Get entity row")
                         objSub = GetEntitybyCriteria(objSelectedFields, objGroupList, Me.gEntityManager)
@@ -490,10 +494,11 @@ Partial Public Class frmImportFromEntity
 
                         Try
 
-                            ' A failed save is only logged. It is not added to i, and the next row
+                            ' A failed save is logged and added to i, and the next row
                             ' still runs.
                             objSub.Update()
                         Catch ex As Exception
+                            i = i + 1
                             LogError.Write(ex, "Import group Data Line")
                         End Try
 
@@ -510,17 +515,18 @@ Partial Public Class frmImportFromEntity
 
             If LogFile = True Then Log("============================group For End")
 
-            Me.ProgressBar1.Visible = False
-            Me.lblProgress.Visible = False
-
-            ' This is set only when the loop ends normally or by cancellation; after an outer
-            ' exception, gIntErrors keeps its earlier value. The count excludes Record Manager and
-            ' save failures.
+            ' This is set when the loop ends normally or by cancellation; after an outer
+            ' exception, the handler below sets it. The count excludes Record Manager failures.
             gIntErrors = i
+
+            Me.BeginInvoke(New MethodInvoker(AddressOf HideImportProgress))
 
         Catch ex As Exception
             ' Any exception outside the per-field handlers lands here and ends the remaining rows.
-            ' It is recorded only when LogFile is True.
+            ' It is always written to the error log and counted; the details below need LogFile.
+            i = i + 1
+            gIntErrors = i
+            LogError.Write(ex, "Import group Data")
             If LogFile = True Then Log("--------------ERROR----------------------------------------------------")
             If LogFile = True Then Log(ex.Message)
             If LogFile = True Then Log(ex.StackTrace)
@@ -528,5 +534,10 @@ Partial Public Class frmImportFromEntity
 
         End Try
 
+    End Sub
+
+    Private Sub HideImportProgress()
+        Me.ProgressBar1.Visible = False
+        Me.lblProgress.Visible = False
     End Sub
 End Class
