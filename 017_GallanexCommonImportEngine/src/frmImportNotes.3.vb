@@ -74,6 +74,7 @@ Partial Public Class frmImportNotes
                 If LogFile Then Log("-----------------------------------------------------------------------")
                 Dim strError As String = ex.ToString
                 LogError.Write(ex, "btnSaveMapping_Click")
+                MessageBox.Show("The mapping could not be saved." & vbCr & vbCr & ex.Message, "Import Tool", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
@@ -172,7 +173,6 @@ Partial Public Class frmImportNotes
                         Try
                             If dgvCboField.Items.Contains(DataGridView1("Excel Fields", DataGridView1.CurrentCell.RowIndex).Value) Then
                                 dgvCboField.Value = DataGridView1("Excel Fields", DataGridView1.CurrentCell.RowIndex).Value
-                                DataGridView1("Excel Fields", DataGridView1.CurrentCell.RowIndex) = dgvCboField
                             End If
                             DataGridView1("Table Fields", DataGridView1.CurrentCell.RowIndex) = dgvCboField
                         Catch ex As Exception
@@ -386,7 +386,9 @@ Partial Public Class frmImportNotes
                         intResult = ImportContactData(gDs, dsMatchedData)
                     Case "GROUP"
                         intResult = ImportGroupData(gDs, dsMatchedData)
-                    Case "OPPORTUNITY"
+                    Case Else
+                        MessageBox.Show("Importing into the selected table is not supported.", "Import Tool", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        CancelImport = True
                 End Select
 
                 ' The import routine returns 0 when no data issues occurred. Any other value leads
