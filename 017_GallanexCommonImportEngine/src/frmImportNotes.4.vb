@@ -550,7 +550,7 @@ Partial Public Class frmImportNotes
                 For i As Integer = 0 To t.Length - 1
                     Dim tmp As CustomEntityFieldDescriptor = CType(t(i), CustomEntityFieldDescriptor)
                     ' Check again for known field
-                    If tmp.Alias Is Nothing = False Then
+                    If tmp.Alias Is Nothing = False AndAlso Not Me.gDgvCboField.Items.Contains(tmp.Alias) Then
                         ' Fields without an alias are skipped. Aliases are appended to the
                         ' template, so they appear in every field combo cloned after this point.
                         Me.gDgvCboField.Items.Add(tmp.Alias)
