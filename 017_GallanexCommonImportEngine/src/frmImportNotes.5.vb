@@ -7,7 +7,8 @@ Partial Public Class frmImportNotes
 
     ''' <summary>
     ''' Imports each spreadsheet row as one new sub-record linked to a company. Returns the number
-    ''' of fields that could not be set, 0 when stopped for a missing company mapping, or 1 on an
+    ''' of fields that could not be set plus rows that could not be saved, 0 when stopped for a
+    ''' missing company mapping, or 1 on an
     ''' unexpected failure.
     ''' </summary>
     Private Function ImportCompanyData(ByVal dsImportedData As DataSet, ByVal dsMappings As DataSet) As Integer
@@ -81,8 +82,8 @@ Partial Public Class frmImportNotes
                             ' Column 0 of a mapping row names the spreadsheet column. Only the
                             ' first mapping row for "Company" supplies the lookup value and lookup
                             ' field.
-                            strCompanyName = CStr(DataRowFields.Item(dr(0).ToString))
                             strCompanyField = dr.Item("Table Fields").ToString
+                            strCompanyName = CStr(DataRowFields.Item(dr(0).ToString))
                             Exit For
                         End If
                     Next
@@ -332,8 +333,7 @@ Partial Public Class frmImportNotes
                 Next
                 If LogFile Then Log("============================ImportRow For End")
                 Try
-                    ' A failed save is logged but not added to the error count, so the row is lost
-                    ' without raising the returned total.
+                    ' A failed save is logged and added to the error count.
                     imp.Update()
                     If LogFile Then Log("Imported Line Added")
                 Catch ex As Exception
@@ -342,6 +342,8 @@ Partial Public Class frmImportNotes
                     If LogFile Then Log(ex.StackTrace)
                     If LogFile Then Log("-----------------------------------------------------------------------")
                     Gallanex.Common.Utilities.LogError.Write(ex, "Import Company Data Line")
+                    errorCount = errorCount + 1
+                    TrackError(errorCount.ToString & ". row not added: " & ProgressBar1.Value.ToString, False)
 
                 End Try
             Next
