@@ -104,7 +104,7 @@ Partial Public Class frmImportNotes
                         Dim strTableName As String = MappingDataRow("Table Name").ToString
 
                         If MappingDataRow("Table Name").ToString = "Contact" Then
-                            strLookupValue = drImportedData.Item(MappingDataRow.Item(0).ToString)
+                            strLookupValue = drImportedData.Item(MappingDataRow.Item(0).ToString).ToString
                             strLookupField = MappingDataRow("Table Fields").ToString
                             If strLookupField <> String.Empty Then
                                 Exit For
@@ -118,8 +118,8 @@ Partial Public Class frmImportNotes
                     If LogFile Then Log(ex.Message)
                     If LogFile Then Log(ex.StackTrace)
                     If LogFile Then Log("-----------------------------------------------------------------------")
-                    ' An empty cell holds DBNull, which cannot be converted to String and lands
-                    ' here. It is then treated like any other blank key.
+                    ' A cell that cannot be read lands here. It is then treated like any other
+                    ' blank key.
                     strLookupValue = ""
                 End Try
 

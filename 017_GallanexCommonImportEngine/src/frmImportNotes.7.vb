@@ -31,7 +31,7 @@ Partial Public Class frmImportNotes
 
     ''' <summary>
     ''' Imports each spreadsheet row as a new sub-entity linked to a group. Returns the number of
-    ''' fields that failed to convert or set, 0 when no group lookup field is mapped, and 1 on an
+    ''' fields that failed to convert or set plus rows that failed to save, 0 when no group lookup field is mapped, and 1 on an
     ''' unexpected error, which looks the same as one failed field.
     ''' </summary>
     Private Function ImportGroupData(ByVal dsImportedData As DataSet, ByVal dsMappings As DataSet) As Integer
@@ -111,7 +111,7 @@ Partial Public Class frmImportNotes
                     For Each drMapping As DataRow In dsMappings.Tables(0).Rows
                         Dim strTableNames As String = drMapping.Item("Table Name").ToString
                         If drMapping.Item("Table Name").ToString = "Group" Then
-                            strLookupValue = CStr(DR1.Item(drMapping.Item(0).ToString()))
+                            strLookupValue = DR1.Item(drMapping.Item(0).ToString()).ToString()
                             LookupFieldName = drMapping.Item("Table Fields").ToString
                             Exit For
                         End If
@@ -405,7 +405,7 @@ Partial Public Class frmImportNotes
 
                 If LogFile Then Log("============================ImportRow For End")
 
-                ' A failed save is logged but does not add to the returned count, and that row's
+                ' A failed save is logged and adds one to the returned count, and that row's
                 ' values are lost.
                 Try
                     newSubEntity.Update()
@@ -415,6 +415,8 @@ Partial Public Class frmImportNotes
                     If LogFile Then Log(ex.StackTrace)
                     If LogFile Then Log("-----------------------------------------------------------------------")
                     LogError.Write(ex, "Import Group Data Line")
+                    intError = intError + 1
+                    TrackError(intError.ToString & ". row not saved: " & ex.Message, False)
                 End Try
 
             Next
@@ -424,7 +426,8 @@ Partial Public Class frmImportNotes
             ProgressBar1.Visible = False
             lblProgress.Visible = False
 
-            ' The count is per field, not per row. A row with three bad cells adds 3.
+            ' The count is per field, plus one per row not saved. A row with three bad cells
+            ' adds 3.
             Return intError
 
         Catch ex As Exception

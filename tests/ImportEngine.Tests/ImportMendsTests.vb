@@ -51,4 +51,33 @@ Public Class ImportMendsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A workbook (data/notes-blank.xls: notes.xls with the second row's Contact cell empty) through the notes import
+    ''' wizard: that row's note goes to the "Gallanex Import Blanks" contact and the other rows are imported as well.
+    ''' </summary>
+    <Fact>
+    Public Sub NoteOfARowWithoutContactGoesToTheBlanksContact()
+        Dim Data As String = Host.SampleCopy()
+        Using App As New Act.UI.ActApplication
+            App.Logon(Data, "Alex Reed", "")
+            Dim Wizard As New frmImportNotes(App)
+            Wizard.Show()
+            Wizard.LoadExcelFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "notes-blank.xls"))
+            Dim Tables As ComboBox = CType(Host.Find(Wizard, "cboACTTableName"), ComboBox)
+            Tables.SelectedIndex = Tables.FindStringExact("Contact")
+            Dim Steps As Wizard = CType(Host.Find(Wizard, "ImportWizard"), Wizard)
+            Steps.SelectedPage = CType(Host.Find(Wizard, "wizTables"), WizardPage)
+            Steps.NavigateNext()
+            Host.OnWindows("MessageBox", DialogResult.OK)
+            Steps.ClickFinish()
+        End Using
+
+        Dim Saved As New DataSet
+        Saved.ReadXml(Data)
+        Dim Blanks As String = CStr(Saved.Tables("Contact").Select("FullName = 'Gallanex Import Blanks'").Single()("ID"))
+        Assert.Equal("Sent samples", Saved.Tables("Note").Select("ContactIDs = '" & Blanks & "'").Single()("Text"))
+        Dim Lee As String = CStr(Saved.Tables("Contact").Select("FullName = 'Lee Carter'").Single()("ID"))
+        Assert.Equal("Asked for a quote", Saved.Tables("Note").Select("ContactIDs = '" & Lee & "'").Single()("Text"))
+    End Sub
+
 End Class
