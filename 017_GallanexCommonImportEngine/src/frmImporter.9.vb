@@ -24,6 +24,7 @@ Partial Public Class frmImporter
     Private Sub bgwContact_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwContact.DoWork
 
         ' Everything runs inside one Try, so an uncaught error stops the remaining rows as well.
+        Dim intRowsProcessed As Integer = 0
         Try
 
             ' Get passed in arguments
@@ -56,7 +57,6 @@ Partial Public Class frmImporter
                 Log("++++++++++++++++++++++++++++")
             End If
 
-            Dim intRowsProcessed As Integer = 0
             Dim cedCustomEntityDescriptor As CustomEntityDescriptor = Nothing
             ' Set the cached entity descriptor
             If cedCustomEntityDescriptor Is Nothing Then cedCustomEntityDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, gStrTableName)
@@ -120,10 +120,9 @@ Partial Public Class frmImporter
                 Dim arContactLookup As New ArrayList
 
 
-                ' Holds the key values of non-contact mappings. A DBNull cell adds an empty entry,
-                ' but a blank or whitespace-only cell adds nothing. That shifts the later
-                ' positions, and the lookup by IndexOf on arraySubEntityFields depends on those
-                ' positions.
+                ' Holds the key values of non-contact mappings. A DBNull, blank or whitespace-only
+                ' cell adds an empty entry so the positions stay aligned, because the lookup by
+                ' IndexOf on arraySubEntityFields depends on those positions.
                 Dim arybContactExclusions As New ArrayList
 
                 For Each rowMap As DataRow In dataMappings.Tables(0).Rows
@@ -156,6 +155,8 @@ Partial Public Class frmImporter
                                 If row.Item(rowMap.Item(0)) IsNot DBNull.Value Then
                                     If row.Item(rowMap.Item(0)).ToString.Trim <> "" Then
                                         arybContactExclusions.Add(row(rowMap.Item(0).ToString).ToString)
+                                    Else
+                                        arybContactExclusions.Add(String.Empty)
                                     End If
                                 Else
                                     arybContactExclusions.Add(String.Empty)
@@ -178,13 +179,17 @@ Partial Public Class frmImporter
                     Dim strContactID As String = ""
 
                     ' The ID is read from the same position that "CONTACTID" has in
-                    ' arrayEntityFields. An empty or non-GUID value throws in New Guid. No inner
-                    ' Try catches that, so it ends the whole import in the outer Catch.
+                    ' arrayEntityFields. An empty value creates a new contact. A non-GUID value
+                    ' throws in New Guid. No inner Try catches that, so it ends the whole import in
+                    ' the outer Catch.
                     strContactID = arContactLookup(arrayEntityFields.IndexOf("CONTACTID")).ToString
 
                     ' The contact is fetched by its ID, and the first element of the result is
-                    ' used.
-                    contact = HostFramework.Contacts.GetContactsByID(Nothing, New Guid() {New Guid(strContactID.ToString)})(0)
+                    ' used when the result is not empty.
+                    If strContactID.Trim <> "" Then
+                        Dim clContactsByID As ContactList = HostFramework.Contacts.GetContactsByID(Nothing, New Guid() {New Guid(strContactID.ToString)})
+                        If clContactsByID IsNot Nothing AndAlso clContactsByID.Count > 0 Then contact = clContactsByID(0)
+                    End If
 
                 Else
 
@@ -207,9 +212,9 @@ Partial Public Class frmImporter
 
                     Dim strErrorMessage As String = String.Empty
 
-                    For Each _field As ContactFieldDescriptor In arrayEntityFields
+                    For Each _field As Object In arrayEntityFields
                         'Создаем строку разделенную запятыми с перечнем обязательных полей
-                        strErrorMessage = strErrorMessage + IIf(strErrorMessage = String.Empty, "", ",") + _field.DisplayName
+                        strErrorMessage = strErrorMessage + IIf(strErrorMessage = String.Empty, "", ",") + If(TypeOf _field Is ContactFieldDescriptor, CType(_field, ContactFieldDescriptor).DisplayName, _field.ToString)
                     Next
 
                     strErrorMessage = strErrorMessage + ":"
@@ -235,9 +240,8 @@ Partial Public Class frmImporter
 
                         'Table Fields - DB
                         If rowMap.Item("Table Name").ToString.ToUpper = "Contact".ToUpper And rowMap.Item("Table Fields").ToString <> String.Empty Then
-                            ' A failure on one contact field is only written to the log, and only
-                            ' when LogFile is on. It is not tracked or counted, and the remaining
-                            ' fields still get processed.
+                            ' A failure on one contact field is tracked and counted, and the
+                            ' remaining fields still get processed.
                             Try
                                 'проверяем есть ли данные? если есть, то проверяем не пустое ли это поле таблице Бд контактов
                                 fieldCustomFieldDescriptor = Nothing
@@ -255,8 +259,8 @@ Partial Public Class frmImporter
 
                                             Case CType(9, FieldDataType)
                                                 ' Convert throws on text that is not numeric. The
-                                                ' Catch below only logs it, and the field keeps its
-                                                ' old value.
+                                                ' Catch below tracks and counts it, and the field
+                                                ' keeps its old value.
                                                 fieldCustomFieldDescriptor.SetValue(contact, Convert.ToDecimal(row.Item(rowMap.Item("Excel Fields"))))
                                                 'Меняем тип поля на integer
                                             Case CType(7, FieldDataType)
@@ -296,6 +300,8 @@ Partial Public Class frmImporter
                                     TrackError(intRowsProcessed.ToString + "Field  descriptor is empty: " + rowMap.Item("Table Fields").ToString, False)
                                 End If
                             Catch ex As Exception
+                                intRowsProcessed = intRowsProcessed + 1
+                                TrackError(intRowsProcessed.ToString + ". Error: contact field not added: " + rowMap.Item("Table Fields").ToString + " reason: " + ex.Message, False)
                                 If LogFile = True Then Log("--------------ERROR----------------------------------------------------")
                                 If LogFile = True Then Log(ex.Message)
                                 If LogFile = True Then Log(ex.StackTrace)
@@ -324,12 +330,14 @@ Partial Public Class frmImporter
 
                     If arraySubEntityFields.Contains(gStrTableName + "ID") Then
 
-                        ' The value at the index of gStrTableName + "ID" must be GUID text, or New
-                        ' Guid throws and the whole import stops. That index counts only the
-                        ' entries actually added to arybContactExclusions.
-                        Dim gStrEntityId As New Guid(arybContactExclusions(arraySubEntityFields.IndexOf(gStrTableName + "ID")).ToString)
+                        ' A non-empty value at the index of gStrTableName + "ID" must be GUID text,
+                        ' or New Guid throws and the whole import stops. An empty value creates a
+                        ' new record.
+                        If arybContactExclusions(arraySubEntityFields.IndexOf(gStrTableName + "ID")).ToString.Trim <> "" Then
+                            Dim gStrEntityId As New Guid(arybContactExclusions(arraySubEntityFields.IndexOf(gStrTableName + "ID")).ToString)
 
-                        Entity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(gStrEntityId, cesmCustomEntityManager)
+                            Entity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(gStrEntityId, cesmCustomEntityManager)
+                        End If
 
                     Else
 
@@ -420,9 +428,11 @@ Partial Public Class frmImporter
                                 End If
 
                             Catch ex As Exception
-                                ' A failure while appending contacts is neither logged nor
-                                ' counted, and the row goes on to its field mapping.
+                                ' A failure while appending contacts is tracked and counted, and
+                                ' the row goes on to its field mapping.
                                 Dim str As String = ""
+                                intRowsProcessed = intRowsProcessed + 1
+                                TrackError(intRowsProcessed.ToString + ". Error: contact not attached to entity: " + ex.Message + "Contact: " + contact.ID.ToString, False)
                             End Try
                         Else
                             ' This replaces the entity's contact list with the current contact
@@ -845,18 +855,21 @@ Partial Public Class frmImporter
             Next
             If LogFile = True Then Log("============================Contact For End")
 
-            ' gIntErrors counts only the field failures caught in the custom table section.
-            ' Contact field failures, missing descriptors, unknown record managers and entity
-            ' update failures are logged without being counted. A cancelled run still reaches this
-            ' line, but a run ended by an exception does not.
+            ' gIntErrors counts the field failures caught in the custom table and contact sections
+            ' and failed contact attachments. Missing descriptors, unknown record managers and
+            ' entity update failures are logged without being counted. A cancelled run still
+            ' reaches this line; a run ended by an exception sets the count in the Catch below.
             gIntErrors = intRowsProcessed
 
 
         Catch ex As Exception
 
             ' Any exception not caught per field ends the run here, for example a bad GUID, a
-            ' failed contact Update or a failed lookup. Rows saved earlier stay saved, and
-            ' gIntErrors keeps its previous value.
+            ' failed contact Update or a failed lookup. Rows saved earlier stay saved, the error
+            ' is tracked, and gIntErrors takes the count including it.
+            intRowsProcessed = intRowsProcessed + 1
+            TrackError(intRowsProcessed.ToString + ". Error: import stopped: " + ex.Message, False)
+            gIntErrors = intRowsProcessed
             If LogFile = True Then Log("--------------ERROR---Import Contact Data------------------------------")
             If LogFile = True Then Log(ex.Message)
             If LogFile = True Then Log(ex.StackTrace)
