@@ -26,6 +26,8 @@ Partial Public Class frmImporter
         ' Don't let the user know there was an error if the user canceled the import.
         If e.Cancelled = True Then
             MessageBox.Show("Import canceled.")
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Import failed: " & e.Error.Message, "Import Tool")
         ElseIf gIntErrors > 0 Then
             If MessageBox.Show("ERRORS: There were data issues during the import." & _
                     ControlChars.Cr & ControlChars.Cr & _
