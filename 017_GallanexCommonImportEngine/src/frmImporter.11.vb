@@ -25,6 +25,8 @@ Partial Public Class frmImporter
     ''' </summary>
     Private Sub bgwCompany_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwCompany.DoWork
 
+        Dim intErrors As Integer = 0
+
         Try
 
             '=== Declarations
@@ -55,7 +57,6 @@ Partial Public Class frmImporter
             If LogFile = True Then Log("++++++++++++++++++++++++++++")
 
             '=== Local variables
-            Dim intErrors As Integer = 0
 
 
             '=== Entity Descriptor
@@ -152,9 +153,13 @@ Partial Public Class frmImporter
                     ' the alignment above.
                     strCompanyID = CompanyValues(objFieldList.IndexOf("COMPANYID"))
 
-                    ' The value must parse as a GUID. An empty or malformed cell makes New Guid
+                    ' A non-empty value must parse as a GUID. A malformed cell makes New Guid
                     ' throw, and the outer Catch then stops the whole import, not just this row.
-                    objEntity = HostFramework.Companies.GetCompaniesByID(Nothing, New Guid() {New Guid(strCompanyID.ToString)})(0)
+                    ' An empty cell creates a new company.
+                    If strCompanyID.Trim <> "" Then
+                        Dim lstFound As CompanyList = HostFramework.Companies.GetCompaniesByID(Nothing, New Guid() {New Guid(strCompanyID.ToString)})
+                        If Not lstFound Is Nothing AndAlso lstFound.Count > 0 Then objEntity = lstFound(0)
+                    End If
 
                 Else
 
@@ -280,11 +285,13 @@ Partial Public Class frmImporter
                 Dim objSubEntity As CustomSubEntityGallanex = Nothing
                 ' The sub-entity key field is named after the table plus "ID". Its value comes
                 ' from companyFields at the same position and must parse as a GUID, or the outer
-                ' Catch ends the import.
+                ' Catch ends the import. An empty value creates a new entity.
                 If lstSubEntityFields.Contains(gStrTableName & "ID") Then
-                    Dim guidSub As New Guid(companyFields(lstSubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
+                    If companyFields(lstSubEntityFields.IndexOf(gStrTableName & "ID")).ToString.Trim <> "" Then
+                        Dim guidSub As New Guid(companyFields(lstSubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
 
-                    objSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(guidSub, objEntityManager)
+                        objSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(guidSub, objEntityManager)
+                    End If
                 Else
                     '=== lets find the entity based on the choices made by the user
                     objSubEntity = GetEntitybyCriteria(lstSubEntityFields, companyFields, objEntityManager)
@@ -344,6 +351,8 @@ Partial Public Class frmImporter
 
                         Catch ex As Exception
                             Dim c = ""
+                            intErrors = intErrors + 1
+                            TrackError(intErrors.ToString & ". Error: companies not attached: " & ex.Message & "Company: " & objEntity.ID.ToString, False)
 
 
                         End Try
@@ -732,12 +741,16 @@ Partial Public Class frmImporter
             Next
 
             If LogFile = True Then Log("============================company For End")
-            ' Also reached after a cancel, since Exit For lands just above. intErrors only counts
-            ' sub-entity field conversion failures. It is not updated when the outer Catch ends
-            ' the import.
+            ' Also reached after a cancel, since Exit For lands just above. intErrors counts
+            ' sub-entity field conversion failures and failed links. The outer Catch adds one
+            ' and stores it when it ends the import.
             gIntErrors = intErrors
 
         Catch ex As Exception
+
+            intErrors = intErrors + 1
+            TrackError(intErrors.ToString & ". Error: " & ex.Message, False)
+            gIntErrors = intErrors
 
             If LogFile = True Then Log("--------------ERROR----------------------------------------------------")
             If LogFile = True Then Log(ex.Message)
