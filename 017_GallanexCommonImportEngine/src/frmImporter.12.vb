@@ -25,6 +25,8 @@ Partial Public Class frmImporter
         If e.Cancelled Then
             ' Report results
             MessageBox.Show("Import canceled.")
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Import failed: " & e.Error.Message, "Import Tool")
         Else
             ' When errors were counted, the report is offered and the form is not closed.
             If gIntErrors > 0 Then
