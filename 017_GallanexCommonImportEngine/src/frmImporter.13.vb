@@ -126,19 +126,22 @@ Partial Public Class frmImporter
 
                 Next
 
-                ' If GROUPID is a key, the row's value must parse as a Guid. An empty or
-                ' malformed value throws and is caught by the outer handler, which stops all
-                ' remaining rows.
+                ' If GROUPID is a key, a non-empty value must parse as a Guid. An empty value
+                ' creates a new group. A malformed value throws and is caught by the outer
+                ' handler, which stops all remaining rows.
                 If ImportEntityFields.Contains("GROUPID") Then
                     Dim TikrITEmIDValue As String = ""
 
                     TikrITEmIDValue = CStr(ListImports.Item(ImportEntityFields.IndexOf("GROUPID")))
 
 
-                    Dim ParentIDs(0) As Guid
-                    ParentIDs(0) = New Guid(TikrITEmIDValue.ToString)
+                    If TikrITEmIDValue.Trim <> "" Then
+                        Dim ParentIDs(0) As Guid
+                        ParentIDs(0) = New Guid(TikrITEmIDValue.ToString)
 
-                    gGroup = HostFramework.Groups.GetGroupsByID(Nothing, ParentIDs)(0)
+                        Dim glFound As Act.Framework.Groups.GroupList = HostFramework.Groups.GetGroupsByID(Nothing, ParentIDs)
+                        If glFound IsNot Nothing AndAlso glFound.Count > 0 Then gGroup = glFound(0)
+                    End If
 
                 Else
                     gGroup = Me.GetGroupbyCriteria(ImportEntityFields, ListImports)
@@ -246,8 +249,10 @@ Partial Public Class frmImporter
                 ' Otherwise the key values in ListGroups are used as criteria.
                 If SubEntityFields.Contains(gStrTableName & "ID") Then
 
-                    Dim strFieldGuid As Guid = New Guid(ListGroups(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
-                    gOwner = Classes.CustomSubEntity.GetCustomSubEntityByGuid(strFieldGuid, mGroupSub)
+                    If ListGroups(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString.Trim <> "" Then
+                        Dim strFieldGuid As Guid = New Guid(ListGroups(SubEntityFields.IndexOf(gStrTableName & "ID")).ToString)
+                        gOwner = Classes.CustomSubEntity.GetCustomSubEntityByGuid(strFieldGuid, mGroupSub)
+                    End If
 
                 Else
 
@@ -268,8 +273,7 @@ Partial Public Class frmImporter
                     ' groups are replaced by this single group.
                     If CustomTableKey = True And Me.cbxAttachMultipleEntitiesToCustomTable.Checked = True Then
 
-                        ' Any exception in this block is discarded. It is neither logged nor
-                        ' counted.
+                        ' Any exception in this block is tracked and counted.
                         Try
 
                             Dim gl As Act.Framework.Groups.GroupList = gOwner.GetGroups(Nothing)
@@ -292,7 +296,8 @@ Partial Public Class frmImporter
                             End If
 
                         Catch ex As Exception
-
+                            intErrorCount = intErrorCount + 1
+                            Me.TrackError(intErrorCount.ToString & ". Error: groups not attached: " & ex.Message & "Group: " & gGroup.ID.ToString, False)
                         End Try
                     Else
                         ' This change is not saved here. It is saved by the Update after the
@@ -662,6 +667,7 @@ Partial Public Class frmImporter
             If LogFile Then Log(ex.Message)
             If LogFile Then Log(ex.StackTrace)
             If LogFile Then Log("-----------------------------------------------------------------------")
+            Throw
         End Try
     End Sub
 #End Region

@@ -28,6 +28,10 @@ Partial Public Class frmImporter
 
             MessageBox.Show("Import canceled.")
 
+        ElseIf e.Error IsNot Nothing Then
+
+            MessageBox.Show("Import failed: " & e.Error.Message, "Import Tool")
+
         Else
             ' With errors, the form stays open so the report can be viewed. Only a clean run
             ' closes it.

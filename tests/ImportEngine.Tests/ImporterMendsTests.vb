@@ -56,4 +56,13 @@ Public Class ImporterMendsTests
         Assert.Equal("555-0301", Saved.Tables("Contact").Select("FullName = 'Jo Banks'").Single()("BUSINESS_PHONE"))
     End Sub
 
+    ''' <summary>
+    ''' A blank group ID: the row becomes a new group (New Guid threw on it, which ended the whole import).
+    ''' </summary>
+    <Fact>
+    Public Sub BlankGroupIdImportsAsNewGroup()
+        Dim Saved As DataSet = Import("Group", 2, "GROUPID,Group Name" & vbCrLf & ",Suppliers" & vbCrLf)
+        Assert.Single(Saved.Tables("Group").Select("Name = 'Suppliers'"))
+    End Sub
+
 End Class
