@@ -49,7 +49,7 @@ Partial Public Class frmImporter
             Dim dsMappings As New DataSet
             Dim bgNext As New BackgroundArgs
             ' e.Argument must be the BackgroundArgs passed to RunWorkerAsync. Anything else fails
-            ' the conversion, and the outer Catch ends the import with only a log entry.
+            ' the conversion, and the outer Catch ends the import and passes the error on.
             bgNext = e.Argument
 
             dsImport = bgNext.ImportedData
@@ -64,8 +64,8 @@ Partial Public Class frmImporter
             If LogFile Then Log("++++++++++++++++++++++++++++")
             If LogFile Then Log("Opportunity")
             If LogFile Then Log("++++++++++++++++++++++++++++")
-            ' Counts only failed field writes on the custom record. The total is copied to
-            ' gIntErrors after the row loop.
+            ' Counts failed field writes and failed links on the custom record. The total is
+            ' copied to gIntErrors after the row loop.
             Dim intErrors As Integer = 0
             Dim objEntityDescriptor As CustomEntityDescriptor = Nothing
             If objEntityDescriptor Is Nothing Then
@@ -140,13 +140,16 @@ Partial Public Class frmImporter
                 Next
 
                 ' With OPPORTUNITYID among the key fields, the opportunity is fetched directly by
-                ' its Guid. An empty or malformed ID cell makes New Guid throw, and since only the
-                ' outer Try covers this, the whole import stops.
+                ' its Guid. An empty ID cell creates a new opportunity. A malformed one makes New
+                ' Guid throw, and since only the outer Try covers this, the whole import stops.
                 If FieldsEntity.Contains("OPPORTUNITYID") Then
                     Dim id As String = ""
                     id = entityImportValuesLabels.Item(FieldsEntity.IndexOf("OPPORTUNITYID"))
 
-                    objOpportunity = HostFramework.Opportunities.GetOpportunitiesByID(Nothing, New Guid() {New Guid(id.ToString)})(0)
+                    If id.Trim <> "" Then
+                        Dim oppsByID As OpportunityList = HostFramework.Opportunities.GetOpportunitiesByID(Nothing, New Guid() {New Guid(id.ToString)})
+                        If oppsByID IsNot Nothing AndAlso oppsByID.Count > 0 Then objOpportunity = oppsByID.Item(0)
+                    End If
                 Else
 
                     objOpportunity = GetOpportunitybyCriteria(FieldsEntity, entityImportValuesLabels)
@@ -269,8 +272,8 @@ Partial Public Class frmImporter
                     ' replaced by just this opportunity.
                     If bolMultipleEntitiesPerCustomTable = True _
                     And Me.cbxAttachMultipleEntitiesToCustomTable.Checked = True Then
-                        ' Any failure while appending links is swallowed. It is neither counted
-                        ' nor passed to TrackError, and the row continues.
+                        ' Any failure while appending links is tracked and counted, and the row
+                        ' continues.
                         Try
                             Dim oppList As OpportunityList = objEntity.GetOpportunities(Nothing)
                             If oppList Is Nothing = False Then
@@ -294,6 +297,8 @@ Partial Public Class frmImporter
 
                         Catch ex As Exception
                             Dim StrList As String = ""
+                            intErrors = intErrors + 1
+                            TrackError(intErrors.ToString & ". Error: opportunities not attached: " & ex.Message & "Opportunity: " & objOpportunity.ID.ToString, False)
                         End Try
                     Else
                         objEntity.SetOpportunities(HostFramework.Opportunities.GetOpportunityAsOpportunityList(objOpportunity))
@@ -607,6 +612,7 @@ Partial Public Class frmImporter
             If LogFile Then Log(ex.Message)
             If LogFile Then Log(ex.StackTrace)
             If LogFile Then Log("-----------------------------------------------------------------------")
+            Throw
         End Try
     End Sub
 

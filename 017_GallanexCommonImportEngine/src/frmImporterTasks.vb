@@ -29,6 +29,8 @@ Partial Public Class frmImporter
     Private Sub bgwOpportunity_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwOpportunity.RunWorkerCompleted
         If e.Cancelled = True Then
             MessageBox.Show("Import canceled.")
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Import failed: " & e.Error.Message, "Import Tool")
         ElseIf gIntErrors > 0 Then
             If MessageBox.Show("ERRORS: There were data issues during the import." & vbCr & vbCr & " Do you want to view the report?", _
                    "Import Tool", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
