@@ -196,7 +196,7 @@ Partial Public Class frmImporter
                             Else
                                 If dr.Item(3) = True Then
 
-                                    If dr.Item(2).ToString.ToUpper = gStrTableName + "ID" Then
+                                    If dr.Item(2).ToString.ToUpper = UCase(gStrTableName) + "ID" Then
                                         SubentityField.Add(dr.Item(2))
                                     Else
                                         SubentityField.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(2), CustomSubEntity.GetEntityManager(HostFramework, dr.Item(1))))
@@ -282,9 +282,9 @@ Partial Public Class frmImporter
                                 If dr.Item(3) = True Then
                                     ' A custom field named after its own table plus "ID" (for
                                     ' example table "Orders", field "ordersid") is added as the
-                                    ' upper-case name "ORDERSID" instead of a descriptor.
+                                    ' name "OrdersID" the import looks up, instead of a descriptor.
                                     If dr.Item(2).ToString.ToUpper = dr.Item(1).ToString.ToUpper + "ID" Then
-                                        SubentityField.Add(dr.Item(1).ToString.ToUpper + "ID")
+                                        SubentityField.Add(gStrTableName + "ID")
                                     Else
                                         SubentityField.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(2).ToString, CustomSubEntity.GetEntityManager(HostFramework, dr.Item(1))))
                                     End If
