@@ -203,6 +203,8 @@ Partial Public Class frmImporter
             End Using
             Dim Savedatatable As Boolean = False
             Dim dt As DataTable
+            cboSheetNames.Items.Clear()
+            cboSheetNames.Text = ""
             For Each dt In gDs2.Tables
                 ' The comparison ignores case, so a table named "worksheet" or "WORKSHEET" is
                 ' listed as well. Only tables with that name become selectable sheets.
@@ -272,7 +274,7 @@ Partial Public Class frmImporter
     Public Sub LoadExcelFile(ByVal strFileName As String)
 
         Try
-            ' The combo is enabled before the workbook is opened, so it stays enabled if opening
+            ' The combo is enabled before the workbook is opened and is disabled again if opening
             ' fails.
             Me.cboSheetNames.Enabled = True
             If LogFile = True Then Log("++++++++++++++++++++++++++++")
@@ -314,6 +316,9 @@ Partial Public Class frmImporter
             End If
             xlApp.Quit()
         Catch ex As Exception
+            Me.cboSheetNames.Enabled = False
+            Me.gStrFileName = String.Empty
+            lblExcelFile.Text = ""
             If LogFile = True Then Log("--------------ERROR----------------------------------------------------")
             If LogFile = True Then Log(ex.Message)
             If LogFile = True Then Log(ex.StackTrace)
