@@ -34,7 +34,7 @@ Partial Public Class frmImporter
                 ' so empty fields in the record match. Values must line up index-by-index with
                 ' Fields.
                 If Values(x).ToString.Trim = "" Then
-                    c(x) = New Criteria(LogicalOperator.Null, 0, 0, _
+                    c(x) = New Criteria(LogicalOperator.And, 0, 0, _
                     HostFramework.Lookups.GetCriteriaColumn(field), _
                     OperatorEnum.IsNull, ValueEnum.Null)
                 Else
@@ -47,7 +47,7 @@ Partial Public Class frmImporter
             Next
 
             ' The final criterion must carry no connector, so a trailing And is cleared;
-            ' blank-value criteria already carry Null.
+            ' every criterion is built with And.
             If c(c.Length - 1).LogicalOperator = Lookups.LogicalOperator.And Then c(c.Length - 1).LogicalOperator = Lookups.LogicalOperator.Null
 
             Dim GroupLookup As GroupLookup = HostFramework.Lookups.LookupGroupsReplace(c)
@@ -79,7 +79,7 @@ Partial Public Class frmImporter
             For Each xfield As MutableEntityFieldDescriptor In Fields
 
                 If Values(x).ToString.Trim = "" Then
-                    c(x) = New Criteria(LogicalOperator.Null, 0, 0, _
+                    c(x) = New Criteria(LogicalOperator.And, 0, 0, _
                     HostFramework.Lookups.GetCriteriaColumn(xfield), _
                     OperatorEnum.IsNull, ValueEnum.Null)
                 Else
