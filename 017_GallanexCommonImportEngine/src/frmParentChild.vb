@@ -46,6 +46,10 @@ Public Class frmParentChild
 
     Private Sub btnRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRun.Click
         Try
+            If bgwRelations IsNot Nothing AndAlso bgwRelations.IsBusy Then
+                MessageBox.Show("The relations script is still running.")
+                Exit Sub
+            End If
             ' All four lists must have a value before anything is loaded.
             If cboParentTable.Text = "" Or cboParentKeyField.Text = "" Or cboChildTable.Text = "" Or cboChildKeyField.Text = "" Then
                 MessageBox.Show("Please select an entry from each dropdown box.")
@@ -127,8 +131,7 @@ Public Class frmParentChild
     End Sub
 
     Private Sub bgwRelations_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwRelations.DoWork
-        ' Errors are logged and not rethrown, so RunWorkerCompleted never receives them in
-        ' e.Error.
+        ' Errors are logged and rethrown, so RunWorkerCompleted receives them in e.Error.
         Try
             Dim arguments As New BackgroundArgs
             arguments = CType(e.Argument, BackgroundArgs)
@@ -139,7 +142,7 @@ Public Class frmParentChild
             Dim childDescriptor As CustomEntityDescriptor = Nothing
             childDescriptor = Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, arguments.ChildTable)
             ' If either table cannot be resolved, no child is touched and the worker ends
-            ' normally.
+            ' with an error.
             If childDescriptor IsNot Nothing And parentDescriptor IsNot Nothing Then
                 Dim parentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
                 parentEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(parentDescriptor)
@@ -202,9 +205,12 @@ Public Class frmParentChild
                     ' example, 250 parents report 1 through 250.
                     bgwRelations.ReportProgress(i)
                 Next
+            Else
+                Throw New InvalidOperationException("The selected parent or child table could not be found.")
             End If
         Catch ex As Exception
             LogError.Write(ex, "updatechildtable")
+            Throw
         End Try
     End Sub
 
@@ -217,6 +223,9 @@ Public Class frmParentChild
     Private Sub bgwRelations_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwRelations.RunWorkerCompleted
         If e.Cancelled Then
             MessageBox.Show("Relations script was cancelled.")
+            ProgressBar1.Visible = False
+        ElseIf e.Error IsNot Nothing Then
+            MessageBox.Show("Relations script failed: " & e.Error.Message)
             ProgressBar1.Visible = False
         Else
             MessageBox.Show("Relations created.")
