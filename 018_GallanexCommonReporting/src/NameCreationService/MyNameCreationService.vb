@@ -19,8 +19,11 @@ Public Class MyNameCreationService
 
         ' The counter belongs to this instance and never resets. Names run MyCustomName1,
         ' MyCustomName2 and so on, whatever the container or type, and names already in the
-        ' container are not checked.
+        ' container are skipped.
         counter += 1
+        Do While container IsNot Nothing AndAlso container.Components("MyCustomName" & counter.ToString) IsNot Nothing
+            counter += 1
+        Loop
 
         Return "MyCustomName" & counter.ToString
 
