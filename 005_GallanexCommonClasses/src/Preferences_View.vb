@@ -352,7 +352,7 @@ Public Class Preferences_View
                 SaveFile = True
             Else
                 ' The file is rewritten only when a row is added or a value actually changes.
-                If Not (oDataRow.Item("PreferenceValue") = Value) Then
+                If oDataRow.Item("PreferenceValue") Is DBNull.Value OrElse Not (oDataRow.Item("PreferenceValue") = Value) Then
                     oDataRow.Item("PreferenceValue") = Value
                     SaveFile = True
                 End If

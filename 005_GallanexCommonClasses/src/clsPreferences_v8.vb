@@ -341,7 +341,7 @@ Public Class Preferences_Timeline
 			Else
 				' The file is written only when the value really changes, so setting the same
 				' value does not touch the disk.
-				If Not oRow.Item("PreferenceValue") = Value Then
+				If oRow.Item("PreferenceValue") Is DBNull.Value OrElse Not oRow.Item("PreferenceValue") = Value Then
 					oRow.Item("PreferenceValue") = Value
 					bAttributeHasChanged = True
 				End If

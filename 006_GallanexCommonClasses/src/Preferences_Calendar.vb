@@ -1326,7 +1326,7 @@ Public Class Preferences_Calendar
                 oDataSetConfig.Tables(0).Rows.Add(ConfigRow)
                 bWriteToXml = True
             Else
-                If Not row("PreferenceValue") = Value Then
+                If row("PreferenceValue") Is DBNull.Value OrElse Not row("PreferenceValue") = Value Then
                     row("PreferenceValue") = Value
                     bWriteToXml = True
                 End If

@@ -224,7 +224,7 @@ Public Class Preferences_Component
                 NeedSave = True
             Else
                 ' An unchanged value skips the write.
-                If Not tmpDR("PreferenceValue") = Value Then
+                If tmpDR("PreferenceValue") Is DBNull.Value OrElse Not tmpDR("PreferenceValue") = Value Then
                     tmpDR("PreferenceValue") = Value
                     NeedSave = True
                 End If

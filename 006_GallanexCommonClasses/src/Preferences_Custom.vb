@@ -131,7 +131,7 @@ Public Class Preferences_Custom
                 oDataSetConfig.Tables(0).Rows.Add(oDataRow)
                 NeedSave = True
             Else
-                If Not tmpDR("PreferenceValue") = Value Then
+                If tmpDR("PreferenceValue") Is DBNull.Value OrElse Not tmpDR("PreferenceValue") = Value Then
                     tmpDR("PreferenceValue") = Value
                     NeedSave = True
                 End If

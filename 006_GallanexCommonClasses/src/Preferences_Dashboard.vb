@@ -300,7 +300,7 @@ Public Class Preferences_Dashboard
                 oDataSetConfig.Tables(0).Rows.Add(p_odDR)
                 SaveChanges = True
             Else
-                If Not p_oDRAttribute("PreferenceValue") = Value Then
+                If p_oDRAttribute("PreferenceValue") Is DBNull.Value OrElse Not p_oDRAttribute("PreferenceValue") = Value Then
                     p_oDRAttribute("PreferenceValue") = Value
                     SaveChanges = True
                 End If

@@ -927,7 +927,7 @@ Public Class Preferences_Impact
                     oDataRow("PreferenceValue") = Value
                     lChangeRequiresSave = True
                 Else
-                    If Not oDataRow("PreferenceValue") = Value Then
+                    If oDataRow("PreferenceValue") Is DBNull.Value OrElse Not oDataRow("PreferenceValue") = Value Then
                         oDataRow("PreferenceValue") = Value
                         lChangeRequiresSave = True
                     End If

@@ -191,7 +191,7 @@ Public Class Preferences_Powerstrip
                 oDataSetConfig.Tables(0).Rows.Add(p_odDR)
                 SaveChanges = True
             Else
-                If Not p_oDRAttribute("PreferenceValue") = Value Then
+                If p_oDRAttribute("PreferenceValue") Is DBNull.Value OrElse Not p_oDRAttribute("PreferenceValue") = Value Then
                     p_oDRAttribute("PreferenceValue") = Value
                     SaveChanges = True
                 End If

@@ -701,7 +701,7 @@ Public Class Preferences_TaskList
                 bWrite = True
             Else
                 ' An unchanged value causes no disk write.
-                If Not row("PreferenceValue") = Value Then
+                If row("PreferenceValue") Is DBNull.Value OrElse Not row("PreferenceValue") = Value Then
                     row("PreferenceValue") = Value
                     bWrite = True
                 End If

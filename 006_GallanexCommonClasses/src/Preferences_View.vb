@@ -419,7 +419,7 @@ Public Class Preferences_View
         changed = True
       Else
         ' The file is rewritten only when the value actually changes.
-        If Not (row("PreferenceValue") = Value) Then
+        If row("PreferenceValue") Is DBNull.Value OrElse Not (row("PreferenceValue") = Value) Then
           row("PreferenceValue") = Value
           changed = True
         End If

@@ -253,7 +253,7 @@ Public Class Preferences_Component
                 oDataSetConfig.Tables(0).Rows.Add(oRow)
                 bDirty = True
             Else
-                If Not oRowFind("PreferenceValue") = Value Then
+                If oRowFind("PreferenceValue") Is DBNull.Value OrElse Not oRowFind("PreferenceValue") = Value Then
                     oRowFind("PreferenceValue") = Value
                     bDirty = True
                 End If

@@ -832,7 +832,7 @@ Public Class Preferences_Impact
             Else
                 ' The file is written only when the value actually changes, so assigning the
                 ' loaded colours back in the constructor causes no write.
-                If Not myRow("PreferenceValue") = Value Then
+                If myRow("PreferenceValue") Is DBNull.Value OrElse Not myRow("PreferenceValue") = Value Then
                     myRow("PreferenceValue") = Value
                     bUpdate = True
                 End If

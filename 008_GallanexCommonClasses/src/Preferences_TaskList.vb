@@ -745,7 +745,7 @@ Public Class Preferences_TaskList
                 oDataSetConfig.Tables(0).Rows.Add(newrow)
                 NeedtoWrite = True
             Else
-                If Not row("PreferenceValue") = Value Then
+                If row("PreferenceValue") Is DBNull.Value OrElse Not row("PreferenceValue") = Value Then
                     row("PreferenceValue") = Value
                     NeedtoWrite = True
                 End If

@@ -367,7 +367,7 @@ Public Class Preferences_View
                 Updated = True
             Else
                 ' The file is rewritten only when a value actually changes.
-                If Not row("PreferenceValue") = Value Then
+                If row("PreferenceValue") Is DBNull.Value OrElse Not row("PreferenceValue") = Value Then
                     row("PreferenceValue") = Value
                     Updated = True
 

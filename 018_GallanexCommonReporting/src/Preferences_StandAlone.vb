@@ -317,6 +317,7 @@ Public Class Preferences_StandAlone
             oDataSetConfig.WriteXml(AppConfigFilename)
             Return Value
         Catch ex As Exception 'Saving in the same time
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' On any failure, waits one second and tries the write once more. Nothing is returned
             ' either way, and the in-memory change is kept.
             System.Threading.Thread.Sleep(1000)

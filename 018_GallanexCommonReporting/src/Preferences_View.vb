@@ -299,12 +299,12 @@ Public Class Preferences_View
             If MyDataRow Is Nothing Then
                 'Add Row
                 MyDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                MyDataRow.Item("PreferenceName") = AttributeName
+                MyDataRow.Item("PreferenceName") = AttributeName.Trim
                 MyDataRow.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(MyDataRow)
                 lNeedToWrite = True
             Else
-                If Not MyDataRow.Item("PreferenceValue") = Value Then
+                If MyDataRow.Item("PreferenceValue") Is System.DBNull.Value OrElse Not MyDataRow.Item("PreferenceValue") = Value Then
                     'Is a change....
                     MyDataRow.Item("PreferenceValue") = Value
                     lNeedToWrite = True
@@ -326,6 +326,7 @@ Public Class Preferences_View
 
             Return Value
         Catch ex As Exception 'Saving in the same time
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' On any failure, waits one second and tries the write once more. Nothing is returned
             ' either way, and the in-memory change is kept.
             System.Threading.Thread.Sleep(1000)

@@ -354,6 +354,7 @@ Public Class Preferences_StandAlone
             Return Value
 
         Catch ex As Exception
+            Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' A failed write blocks the calling thread for 5 seconds and retries once. Nothing
             ' is returned even when the retry succeeds.
             Threading.Thread.Sleep(5000)

@@ -291,6 +291,7 @@ Public Class Preferences_View
             ' failure.
             Return Value
         Catch ex As Exception
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' On failure, the method waits 5 seconds and retries the write once. It returns
             ' Nothing whether or not the retry succeeds.
             Threading.Thread.Sleep(5000)

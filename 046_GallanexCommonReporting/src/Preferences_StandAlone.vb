@@ -286,6 +286,7 @@ Public Class Preferences_StandAlone
             oDataSetConfig.WriteXml(AppConfigFilename)
             Return Value
         Catch ex As Exception
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
