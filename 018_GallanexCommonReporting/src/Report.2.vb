@@ -11,7 +11,7 @@ Partial Public Class Report
     ''' Runs one scheduled row: it loads the layout, may append a filter, builds the document,
     ''' carries out the row's action and may create activities. It returns False only when the
     ''' output folder cannot be created. Many step failures are emailed and the run continues, while
-    ''' document build and activity failures are rethrown. If PreviewReport is Nothing, a new report
+    ''' layout load, document build and activity failures are rethrown. If PreviewReport is Nothing, a new report
     ''' is created.
     ''' </summary>
     Public Shared Function AutoRun(ByVal CurrentConnectionString As String, ByVal Logger As ReportLogFile, ByVal AutoRunRow As DataRow, ByVal ProductMode As GallanexEnumorators.ProductMode, ByVal TestMode As Boolean, ByVal TestModeEmail As String, ByVal PreviewReport As XtraReportACT, ByVal padFile As String, ByVal usr As String, ByVal pwd As String) As Boolean
@@ -46,23 +46,14 @@ Partial Public Class Report
             End If
             '//REM :: XtraRepXtraReportACTortFile :: REM\\
             Try
-                ' If loading fails, the error is shown and emailed and the run continues.
+                ' If loading fails, the error is logged, emailed and rethrown.
                 PreviewReport.LoadLayout(AutoRunRow("ReportXfile"))
             Catch ex As Exception
-                Try
-                    If AutoRunRow("ReportXfile") Is DBNull.Value Then
-                        MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Else
-                        If MessageBox.Show(AutoRunRow("ReportXfile").ToString & vbCr & vbCr & ex.Message, "Impact Reports", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Yes Then Logger.Open()
-                    End If
-                Catch ex2 As Exception
-                    MessageBox.Show(ex.Message & vbCr & vbCr & ex2.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                End Try
-
-                ' The log is opened whatever answer is given above.
+                ' The log is opened.
                 Logger.Open()
                 Logger.Write(" AutoRun : EmailError 03 = " & ex.Message)
                 EmailError(Logger, ex, "AutoRunReport:LoadLayout", AutoRunRow("ReportXfile"))
+                Throw
             End Try
 
 
@@ -204,16 +195,19 @@ Partial Public Class Report
 
                         Else 'WHERE THERE is A WHERE
                             ' The split is at the first "WHERE " anywhere in the text, including
-                            ' inside a subquery. The condition is joined with AND and no
-                            ' parentheses, so normal SQL precedence applies to any OR already in
-                            ' the clause. For example, "… WHERE A=1 ORDER BY N" becomes "… WHERE
-                            ' A=1  AND f ORDER BY N".
+                            ' inside a subquery. The existing clause and the condition are each
+                            ' put in parentheses and joined with AND. For example, "… WHERE A=1
+                            ' ORDER BY N" becomes "… WHERE (A=1 ) AND (f) ORDER BY N". Where the
+                            ' clause's brackets don't balance (that WHERE is inside a subquery),
+                            ' it is left bare and only the condition is bracketed.
                             Dim QueryStringASFROMWHERE As String = PreviewReport.QueryString.Substring(0, PreviewReport.QueryString.ToUpper.IndexOf("WHERE "))
                             Dim QueryStringASWHERE As String = PreviewReport.QueryString.Substring(PreviewReport.QueryString.ToUpper.IndexOf("WHERE "))
+                            Dim WhereOpen As String = "WHERE (", WhereClose As String = ") AND ("
+                            If QueryStringASWHERE.Split("("c).Length <> QueryStringASWHERE.Split(")"c).Length Then WhereOpen = "WHERE " : WhereClose = " AND ("
                             If QueryStringASWHERE.ToUpper.IndexOf("ORDER BY ") = -1 Then 'no order by
-                                PreviewReport.QueryString = QueryStringASFROMWHERE + QueryStringASWHERE + " AND " + AutoRunRow("SQLRunCriteriaAppend")
+                                PreviewReport.QueryString = QueryStringASFROMWHERE + WhereOpen + QueryStringASWHERE.Substring(6) + WhereClose + AutoRunRow("SQLRunCriteriaAppend") + ")"
                             Else 'THERE IS AN ORDER BY
-                                PreviewReport.QueryString = QueryStringASFROMWHERE + QueryStringASWHERE.Substring(0, QueryStringASWHERE.ToUpper.IndexOf("ORDER BY ")) + " AND " + AutoRunRow("SQLRunCriteriaAppend") + " " + QueryStringASWHERE.Substring(QueryStringASWHERE.ToUpper.IndexOf("ORDER BY "))
+                                PreviewReport.QueryString = QueryStringASFROMWHERE + WhereOpen + QueryStringASWHERE.Substring(6, QueryStringASWHERE.ToUpper.IndexOf("ORDER BY ") - 6) + WhereClose + AutoRunRow("SQLRunCriteriaAppend") + ") " + QueryStringASWHERE.Substring(QueryStringASWHERE.ToUpper.IndexOf("ORDER BY "))
                             End If
                         End If
                     Else
@@ -319,11 +313,11 @@ Partial Public Class Report
                         ' printed. AutoRun still returns True.
                         If PrinterChecksPassed = ExportOptions.PrinterStatus.PrinterIdle Or PrinterChecksPassed = ExportOptions.PrinterStatus.PrinterPrinting Or PrinterChecksPassed = ExportOptions.PrinterStatus.PrinterWarmingUp Then
                             ' Passing False to CreateDocument makes the pages finish building
-                            ' before Print is called. actionprintername is used only for the
-                            ' status check and is not passed to Print.
+                            ' before Print is called. The job goes to actionprintername, the
+                            ' printer whose status was checked.
                             Dim PrintToolBase As ReportPrintTool = New ReportPrintTool(PreviewReport, False)
                             PrintToolBase.Report.CreateDocument(False)
-                            PrintToolBase.Print()
+                            PrintToolBase.Print(AutoRunRow("actionprintername").ToString)
                         Else
                             EmailError(Logger, New Exception("Printer not ready :" + PrinterChecksPassed.ToString), "The printer returned the status of " + PrinterChecksPassed.ToString + " so the print job was cancelled.", AutoRunRow("ReportXfile"))
                         End If
@@ -457,11 +451,10 @@ Partial Public Class Report
                                         Else
                                             PageBreakDV = New System.Data.DataView(DirectCast(PreviewReport.DataSource, System.Data.DataSet).Tables(0), "ImpactReportPageBreakNumber>0", "ImpactReportPageBreakNumber", DataViewRowState.CurrentRows)
                                         End If
-                                        ' PageBreakDV.Table is the underlying table, so dr is the
-                                        ' table's first stored row, not the first row of the
-                                        ' filtered, sorted view. In the TXT, XLS, XLSX and
-                                        ' single-file RTF branches, dr is still Nothing.
-                                        If PageBreakDV.Table.Rows.Count > 0 Then dr = PageBreakDV.Table.Rows(0)
+                                        ' dr is the first row of the filtered, sorted view. In
+                                        ' the TXT, XLS, XLSX and single-file RTF branches, dr is
+                                        ' still Nothing.
+                                        If PageBreakDV.Count > 0 Then dr = PageBreakDV(0).Row
 
                                         Logger.Write(" AutoRun : XtraReportACT action=PDF PostPrintAction" + vbCr)
                                         PostPrintAction(Logger, AutoRunRow, dr, AutoRunRow("actionoutputfilename"), TestMode, TestModeEmail)
@@ -493,13 +486,13 @@ Partial Public Class Report
                                                 End If
                                                 Dim ExportFileName As String = justPathName & "\" & Computer.JustFileNameNoExt(AutoRunRow("actionoutputfilename")) & " " & (CurrentPageBreak + 1).ToString & ".pdf"
                                                 PrintReport.PrintingSystem.ExportToPdf(ExportFileName, pdfExportOptions)
-                                                ' Only here is a failed recipient lookup swallowed,
-                                                ' leaving the previous EMAILTo in place. The HTML
-                                                ' and RTF splits let it throw.
+                                                ' A failed recipient lookup is rethrown, as in the
+                                                ' HTML and RTF splits.
                                                 If EMAILToColumnIsAnEmail Then
                                                     Try
                                                         AutoRunRow("EMAILTo") = drv.Row(EMAILToColumnName)
                                                     Catch ex As Exception
+                                                        Throw
                                                     End Try
                                                 End If
                                                 Logger.Write(" AutoRun : XtraReportACT action=PDF PostPrintAction" + vbCr)
@@ -578,8 +571,9 @@ Partial Public Class Report
                     If System.IO.File.Exists(padFile) Then
 
 
+                        Dim ActFramework As Act.Framework.ActFramework = Nothing
                         Try
-                            Dim ActFramework As New Act.Framework.ActFramework()
+                            ActFramework = New Act.Framework.ActFramework()
 
                             ' The user name is always decrypted. An empty password is passed as
                             ' empty, not decrypted.
@@ -663,6 +657,8 @@ Partial Public Class Report
                             ' The output has already been produced by now, but the caller still
                             ' receives this exception.
                             Throw activityError
+                        Finally
+                            If ActFramework IsNot Nothing AndAlso ActFramework.IsLoggedOn() Then ActFramework.LogOff()
                         End Try
                     End If
                 End If

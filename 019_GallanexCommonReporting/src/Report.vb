@@ -100,11 +100,21 @@ Public Class Report
                         ' The test only looks for "WHERE " anywhere in the upper-cased query, so a
                         ' WHERE inside a subquery also turns the append into AND. Example: "SELECT
                         ' * FROM T" plus "X=1" gives "SELECT * FROM T WHERE X=1"; if WHERE is
-                        ' already present, it gives "... AND X=1".
+                        ' already present, "... WHERE A=1 ORDER BY N" gives "... WHERE (A=1 ) AND
+                        ' (X=1) ORDER BY N". Where the clause's brackets don't balance (that WHERE
+                        ' is inside a subquery), it is left bare and only the condition is bracketed.
                         If prtz.QueryString.ToUpper.IndexOf("WHERE ") = -1 Then
                             prtz.QueryString = prtz.QueryString + " WHERE " + AutoRunRow("SQLRunCriteriaAppend")
                         Else
-                            prtz.QueryString = prtz.QueryString + " AND " + AutoRunRow("SQLRunCriteriaAppend")
+                            Dim QueryStringASFROMWHERE As String = prtz.QueryString.Substring(0, prtz.QueryString.ToUpper.IndexOf("WHERE "))
+                            Dim QueryStringASWHERE As String = prtz.QueryString.Substring(prtz.QueryString.ToUpper.IndexOf("WHERE "))
+                            Dim WhereOpen As String = "WHERE (", WhereClose As String = ") AND ("
+                            If QueryStringASWHERE.Split("("c).Length <> QueryStringASWHERE.Split(")"c).Length Then WhereOpen = "WHERE " : WhereClose = " AND ("
+                            If QueryStringASWHERE.ToUpper.IndexOf("ORDER BY ") = -1 Then
+                                prtz.QueryString = QueryStringASFROMWHERE + WhereOpen + QueryStringASWHERE.Substring(6) + WhereClose + AutoRunRow("SQLRunCriteriaAppend") + ")"
+                            Else
+                                prtz.QueryString = QueryStringASFROMWHERE + WhereOpen + QueryStringASWHERE.Substring(6, QueryStringASWHERE.ToUpper.IndexOf("ORDER BY ") - 6) + WhereClose + AutoRunRow("SQLRunCriteriaAppend") + ") " + QueryStringASWHERE.Substring(QueryStringASWHERE.ToUpper.IndexOf("ORDER BY "))
+                            End If
                         End If
                     End If
                 End If
@@ -190,7 +200,7 @@ Public Class Report
                         ' The document is rebuilt without background page building, so Print
                         ' receives every page.
                         lPrinterTool.Report.CreateDocument(False)
-                        lPrinterTool.Print()
+                        lPrinterTool.Print(AutoRunRow("actionprintername").ToString)
                     Else
                         EmailError(New Exception("Printer not ready :" & lPrinterStatus.ToString), "The printer returned the status of " & lPrinterStatus.ToString & " so the print job was cancelled.", AutoRunRow("ReportXfile"))
                     End If

@@ -17,7 +17,10 @@ namespace DevExpress.XtraReports.UI
         public DevExpress.XtraPrinting.PrintingSystem PrintingSystem { get { return Report.PrintingSystem; } }
 
         /// <summary>Prints the report's rows, a line per row, on the default printer.</summary>
-        public void Print()
+        public void Print() { Print(null); }
+
+        /// <summary>Prints the report's rows, a line per row, on the printer named (the default where none is).</summary>
+        public void Print(string printerName)
         {
             System.Data.DataTable table = Report.DataTable();
             var lines = new System.Collections.Generic.List<string>();
@@ -37,6 +40,7 @@ namespace DevExpress.XtraReports.UI
                         }
                     e.HasMorePages = next < lines.Count;
                 };
+                if (!string.IsNullOrEmpty(printerName)) document.PrinterSettings.PrinterName = printerName;
                 document.Print();
             }
         }
