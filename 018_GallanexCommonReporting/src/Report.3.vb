@@ -313,6 +313,7 @@ Partial Public Class Report
 
             footerBand.Height = 24
             footerBand.Name = MasterBandName & "_footer"
+            If newFooterBand Then Report.Bands.Add(footerBand)
 
             Dim HeaderBand As New ReportHeaderBand
             HeaderBand.Height = 20
@@ -554,6 +555,7 @@ Partial Public Class Report
 
                     labelMasterDetail.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomLeft
                     labelMasterDetail.DataBindings.AddRange(New XRBinding() {New XRBinding("Text", Nothing, TableName & "." & columnGroup)})
+                    headerMaster.Controls.Add(labelMasterDetail)
                 Next
             End If
 
