@@ -231,7 +231,7 @@ Partial Public Class Report
                 parentEven.Name = "StyleParentEven"
 
                 childHeader.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleLeft
-                childHeader.ForeColor = Color.White
+                childHeader.ForeColor = Color.Black
                 childHeader.BackColor = Color.White
                 childHeader.StyleUsing.UseBackColor = True
                 childHeader.StyleUsing.UseBorders = True
