@@ -43,6 +43,8 @@ Partial Public Class Report
         progressBar.Close()
       End If
       Exit Sub
+    Finally
+      progressBar.Dispose()
     End Try
   End Sub
 

@@ -2355,6 +2355,8 @@ Public Class Report
                 localfrmProgress.Hide()
                 localfrmProgress.Close()
             End If
+        Finally
+            localfrmProgress.Dispose()
         End Try
     End Sub
 

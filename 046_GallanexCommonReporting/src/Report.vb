@@ -934,6 +934,8 @@ Public Class Report
                 TheForm.Hide()
                 TheForm.Close()
             End If
+        Finally
+            TheForm.Dispose()
         End Try
     End Sub
 
