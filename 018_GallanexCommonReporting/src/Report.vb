@@ -63,6 +63,7 @@ Partial Public Class Report
                         ' method does not return while the report is still open.
                         [exit].WaitForExit()
                     End Using
+                    Return True
                 Catch
                     ' Any failure to start the process is reported in a message box here and
                     ' is not passed on to the caller.
