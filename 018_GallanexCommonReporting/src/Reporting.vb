@@ -96,7 +96,7 @@ Partial Public Class Report
                 ' Child bands styles.
                 ' Header style.
                 styleChildHeader.TextAlignment = TextAlignment.MiddleLeft
-                styleChildHeader.ForeColor = Color.White
+                styleChildHeader.ForeColor = Color.Black
                 styleChildHeader.BackColor = Color.White
                 styleChildHeader.StyleUsing.UseBackColor = True
                 styleChildHeader.StyleUsing.UseBorders = True
@@ -466,12 +466,12 @@ Partial Public Class Report
                 Dim Counter As Integer = 0
                 For Index As Integer = 0 To Report.FormattingRuleSheet.Count - 1
                     FormatRule = Report.FormattingRuleSheet(Index)
-                    ' The match is a case-insensitive substring test on the rule's condition
-                    ' text, so a rule is attached to every field whose full name appears
-                    ' anywhere in it. A rule mentioning "TOTAL AMOUNT" also attaches to a
-                    ' field named "AMOUNT". Only plain label columns get rules; MEMO and
-                    ' PICTURE columns never do.
-                    If FormatRule.Condition.ToString.ToUpper.Contains(DataMember_.ToString.ToUpper) Then
+                    ' The match is a case-insensitive test on the rule's condition text for
+                    ' the field's full name in square brackets, alone or after a dot. A rule
+                    ' mentioning "[TOTAL AMOUNT]" does not attach to a field named "AMOUNT".
+                    ' Only plain label columns get rules; MEMO and PICTURE columns never do.
+                    Dim ConditionText As String = FormatRule.Condition.ToString.ToUpper
+                    If ConditionText.Contains("[" & DataMember_.ToUpper & "]") OrElse ConditionText.Contains("." & DataMember_.ToUpper & "]") Then
                         detail.FormattingRules.Add(FormatRule)
                     End If
                 Next
