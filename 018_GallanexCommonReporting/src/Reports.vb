@@ -98,6 +98,9 @@ Partial Public Class Report
                                 NewString = "IsNullOrEmpty([" + ColumnName + "])"
                         End Select
                     Else
+                        ' Any apostrophe in a CHARACTER rule's values is doubled before the
+                        ' branches below wrap them in single quotes.
+                        If ReturnType = "CHARACTER" Then Value1 = Value1.ToString.Replace("'", "''") : Value2 = Value2.ToString.Replace("'", "''")
 
                         Select Case ConditionOperator
                             Case ActConditionOperators.Equals
@@ -108,11 +111,17 @@ Partial Public Class Report
                                     Value2 = "'" + Value2 + "'"
                                 End If
                                 If ReturnType = "DATE" Then
-                                    ' For dates, Equals always compares against the current
-                                    ' date and time, and the stored Value1 is discarded.
-                                    Value1 = " Now()"
+                                    ' A stored date is compared by calendar day, as a whole-day
+                                    ' offset from today. A Value1 that is not a date is compared
+                                    ' against the current date and time.
+                                    If IsDate(Value1) Then
+                                        Value1 = " AddDays(Today(), " + (Convert.ToDateTime(Value1).Date - Today).Days.ToString + ")"
+                                        NewString = " GetDate([" + ColumnName + "]) == " + Value1
+                                    Else
+                                        Value1 = " Now()"
+                                    End If
                                 End If
-                                NewString = " [" + ColumnName + "] == " + Value1
+                                If NewString = String.Empty Then NewString = " [" + ColumnName + "] == " + Value1
                             Case ActConditionOperators.NotEquals
                                 If ReturnType = "CHARACTER" Then
                                     Value1 = "'" + Value1 + "'"
@@ -180,17 +189,16 @@ Partial Public Class Report
                                     Value1 = "'" + Value1 + "'"
                                     Value2 = "'" + Value2 + "'"
                                 End If
-                                ' Both ends are exclusive. Value1 10 and Value2 20 give "[Col]
-                                ' > 10 and [Col] < 20", so 10 and 20 themselves do not match.
-                                NewString = "[" + ColumnName + "] > " + Value1 + " and [" + ColumnName + "] < " + Value2
+                                ' Both ends are inclusive. Value1 10 and Value2 20 give "[Col]
+                                ' >= 10 and [Col] <= 20", so 10 and 20 themselves match.
+                                NewString = "[" + ColumnName + "] >= " + Value1 + " and [" + ColumnName + "] <= " + Value2
                             Case ActConditionOperators.NotBetween
                                 If ReturnType = "CHARACTER" Then
                                     Value1 = "'" + Value1 + "'"
                                     Value2 = "'" + Value2 + "'"
                                 End If
-                                ' This is the complement of the exclusive Between only away
-                                ' from the ends: the values 10 and 20 match neither Between
-                                ' nor NotBetween.
+                                ' This is the complement of the inclusive Between: the values
+                                ' 10 and 20 match Between and not NotBetween.
                                 NewString = "[" + ColumnName + "] < " + Value1 + " or [" + ColumnName + "] > " + Value2
                             Case ActConditionOperators.Contains
                                 If ReturnType = "CHARACTER" Then
