@@ -281,7 +281,9 @@ Public Class frmLogin
         Dim ExtendedProperties As String = String.Empty
 
         Dim username As String = "User Id=" & Me.txtUser.Text.Trim() & ";"
-        Dim pw As String = "Password=" & Me.txtPassword.Text.Trim() & ";"
+        Dim pwBuilder As OleDbConnectionStringBuilder = New OleDbConnectionStringBuilder
+        pwBuilder("Password") = Me.txtPassword.Text
+        Dim pw As String = pwBuilder.ConnectionString & ";"
         Dim timeout As String = "Connect Timeout=30"
 
         Try
