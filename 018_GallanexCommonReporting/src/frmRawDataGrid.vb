@@ -73,9 +73,9 @@ Public Class frmRawDataGrid
                 exporter.IncludeHeaders = True
 
                 ' FileMode.Create overwrites any existing file at this path.
-                Dim stream As New FileStream(sfd.FileName, System.IO.FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-                exporter.Export(stream)
-                stream.Close()
+                Using stream As New FileStream(sfd.FileName, System.IO.FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
+                    exporter.Export(stream)
+                End Using
 
                 If File.Exists(sfd.FileName) Then
                     Dim dr = MessageBox.Show("Open the file now?                         ", "Impact Report Designer", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
@@ -88,8 +88,9 @@ Public Class frmRawDataGrid
             End If
 
         Catch ex As Exception
-            ' Failures are logged here and not rethrown, so the user sees no message.
+            ' Failures are logged here and not rethrown; the user is told the export failed.
             LogError.Write(ex, "uiBtnExport_Click")
+            MessageBox.Show("The export could not be completed." & ControlChars.Cr & ControlChars.Cr & ex.Message, "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub

@@ -102,8 +102,9 @@ Public Class frmRawDataGrid
                 Return
             End If
         Catch ex As Exception
-            ' Errors are only logged; the user sees no message.
+            ' Errors are logged, and the user is told the export failed.
             LogError.Write(ex, "uiBtnExport_Click")
+            MessageBox.Show("The export could not be completed." & ControlChars.Cr & ControlChars.Cr & ex.Message, "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
