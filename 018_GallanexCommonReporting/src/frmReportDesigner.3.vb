@@ -53,6 +53,9 @@ Partial Public Class frmReportDesigner
                     If xtraReportACT1.ReportDataSet <> String.Empty Then
                         MessageBox.Show("This report was created using the 'Report Wizard' and cannot be used as a sub report.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                         e.Component.Dispose()
+                        xtraReportACT1.Dispose()
+                        FrmAddForeignKey.Dispose()
+                        SubReportFileName.Dispose()
                         Exit Sub
                     End If
 
@@ -135,7 +138,10 @@ End Sub"
                         ' If the link dialog is cancelled, the subreport control is removed again.
                         e.Component.Dispose()
                     End If
+                    xtraReportACT1.Dispose()
+                    FrmAddForeignKey.Dispose()
                 End If
+                SubReportFileName.Dispose()
             End If
             ' An XRSubreport is also an XRControl, so a subreport that was just linked falls
             ' through into this block as well.
@@ -167,7 +173,7 @@ End Sub"
                         If TypeOf c2 Is DetailReportBand Then
                             ' This only warns. The field is still rebound below to its original
                             ' view.
-                            If strfull.Contains(CType(c1.Parent, DetailReportBand).DataMember) = False Then
+                            If strfull.Contains(CType(c2, DetailReportBand).DataMember) = False Then
                                 MessageBox.Show("This field was dropped onto the wrong report band. Please move this field to the appropriate band named :" & strfull.Substring(0, strfull.LastIndexOf(".")) & ".", "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                             End If
                         ElseIf TypeOf c2 Is DetailBand Then

@@ -284,7 +284,7 @@ Partial Public Class frmReportDesigner
                         If TypeOf targetControl Is DetailReportBand Then
                             ' This only warns. The binding is not moved to the detail band's
                             ' member.
-                            If Not dataMember.Contains(CType(newControl.Parent, DetailReportBand).DataMember) Then
+                            If Not dataMember.Contains(CType(targetControl, DetailReportBand).DataMember) Then
                                 MessageBox.Show("This field was dropped onto the wrong report band. Please move this field to the appropriate band named :" & dataMember.Substring(0, dataMember.LastIndexOf(".")) & ".", "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                         ElseIf TypeOf targetControl Is DetailBand Then
