@@ -112,9 +112,12 @@ Partial Class frmReportDesigner
 
                 ' FileMode.Create replaces any existing file at the chosen path.
                 Dim fs As FileStream = New FileStream(dialog.FileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-                exp.Export(fs)
-                ' The stream is closed before the file is checked and offered for opening.
-                fs.Close()
+                Try
+                    exp.Export(fs)
+                Finally
+                    ' The stream is closed before the file is checked and offered for opening.
+                    fs.Close()
+                End Try
 
                 If IO.File.Exists(dialog.FileName) Then
                     If MessageBox.Show("Open the file now?                         ", "Impact Report Designer", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
@@ -571,9 +574,9 @@ Partial Class frmReportDesigner
                 'Get the Column Caption smart name (short description) of the field
                 Dim rows_FunctionColumn() As DataRow = Nothing
                 ' Looks up a short display name for each field by its unquoted name and the
-                ' object's NameStr. The first matching row supplies the AltName, and fields with
+                ' object's unquoted name. The first matching row supplies the AltName, and fields with
                 ' no match keep their own name.
-                rows_FunctionColumn = dtACT_COLUMNS.Select("(FUNCTIONCOLUMN = '" & Replace(field.NameStrNotQuoted, "'", "''") & "') AND (PROVIDER_VIEWNAME = '" & Replace(metadataObject.NameStr, "'", "''") & "')")
+                rows_FunctionColumn = dtACT_COLUMNS.Select("(FUNCTIONCOLUMN = '" & Replace(field.NameStrNotQuoted, "'", "''") & "') AND (PROVIDER_VIEWNAME = '" & Replace(metadataObject.NameStrNotQuoted, "'", "''") & "')")
 
                 If rows_FunctionColumn.Length > 0 Then
                     field.AltName = rows_FunctionColumn(0).Item("DISPLAYNAME")

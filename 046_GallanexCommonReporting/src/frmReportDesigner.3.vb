@@ -503,10 +503,10 @@ Partial Public Class frmReportDesigner
             Dim aRows() As DataRow
             For Each mdf In metadataObject.Fields
                 aRows = Nothing
-                ' Fields are matched by unquoted field name and the table's NameStr. Only the
+                ' Fields are matched by unquoted field name and the table's unquoted name. Only the
                 ' first matching row's DISPLAYNAME is used, and fields with no row keep their
                 ' AltName.
-                aRows = dtACT_COLUMNS.Select("(FUNCTIONCOLUMN = '" & mdf.NameStrNotQuoted & "') AND (PROVIDER_VIEWNAME = '" & metadataObject.NameStr & "')")
+                aRows = dtACT_COLUMNS.Select("(FUNCTIONCOLUMN = '" & mdf.NameStrNotQuoted & "') AND (PROVIDER_VIEWNAME = '" & metadataObject.NameStrNotQuoted & "')")
 
                 If aRows.Length > 0 Then
                     mdf.AltName = CStr(aRows(0)("DISPLAYNAME"))
