@@ -312,10 +312,8 @@ Partial Public Class frmReportDesigner
 
                 Image64 = Base64fromImage(chosenFile)
                 ' The MIME subtype is the extension without its dot, so photo.png gives
-                ' "data:image/png;base64,...". A file with no extension makes Remove(0, 1) throw,
-                ' and with no Catch here the exception leaves this method after the dialog is
-                ' disposed.
-                usrReportEmail1.htmlEditControl1.InsertHTMLElement("img").SetAttribute("src", "data:image/" & fInfo.Extension.Remove(0, 1) & ";base64," & Image64)
+                ' "data:image/png;base64,...". A file with no extension gives an empty subtype.
+                usrReportEmail1.htmlEditControl1.InsertHTMLElement("img").SetAttribute("src", "data:image/" & fInfo.Extension.TrimStart("."c) & ";base64," & Image64)
             End If
         Finally
             If OpenFileDlg IsNot Nothing Then
@@ -464,7 +462,7 @@ Partial Public Class frmReportDesigner
             AttachmentFilePathandName = TempReportName
             If (UsrReportOptions1.EMAILRadAsBody.Checked = True) Then AttachmentFilePathandName = ""
 
-            Email.SendEmailviaOutLook("", "", EmailBody, Me.Report.DisplayName, False, False, False, AttachmentFilePathandName, True)
+            Email.SendEmailviaOutLook("", "", EmailBody, If(EmailSubject <> String.Empty, EmailSubject, Me.Report.DisplayName), False, False, False, AttachmentFilePathandName, True)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
