@@ -50,11 +50,13 @@ Partial Public Class frmRun
         End Get
         Set(ByVal value As Boolean)
             _FromDesigner = value
-            ' Setting this property forces the criteria choice to index 1 and locks it. On close,
+            ' Setting this property to True forces the criteria choice to index 1 and locks it. On close,
             ' index 1 saves "NEVER" and skips PrintReport("RememberFilters"), so a run from the
             ' designer never stores its criteria.
-            Me.cboReportCriteria.SelectedIndex = 1
-            Me.cboReportCriteria.Enabled = False
+            If value Then
+                Me.cboReportCriteria.SelectedIndex = 1
+                Me.cboReportCriteria.Enabled = False
+            End If
 
         End Set
     End Property
