@@ -120,7 +120,7 @@ Partial Public Class frmRun
                         Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.ToUpper.LastIndexOf(" WHERE ")).Trim
                     End If
                 Else
-                    Dim StatementArray() As String = Split(Report.QueryString.ToString.ToUpper, "UNION ALL ", , CompareMethod.Text)
+                    Dim StatementArray() As String = Split(Report.QueryString.ToString, "UNION ALL ", , CompareMethod.Text)
                     For Index As Integer = 0 To StatementArray.Length - 1
                         If StatementArray(Index).ToUpper.IndexOf(" WHERE ") <> -1 Then
                             ' Everything after WHERE in the part is dropped, including any ORDER
@@ -146,7 +146,7 @@ Partial Public Class frmRun
                         Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.ToUpper.LastIndexOf(" WHERE ")).Trim
                     End If
                 Else
-                    Dim StatementArray() As String = Split(Report.QueryString.ToString.ToUpper, "UNION ", , CompareMethod.Text)
+                    Dim StatementArray() As String = Split(Report.QueryString.ToString, "UNION ", , CompareMethod.Text)
                     For Index As Integer = 0 To StatementArray.Length - 1
                         If StatementArray(Index).ToUpper.IndexOf(" WHERE ") <> -1 Then
                             StatementArray(Index) = StatementArray(Index).Substring(0, StatementArray(Index).ToUpper.IndexOf(" WHERE ")).Trim
@@ -191,7 +191,7 @@ Partial Public Class frmRun
                     ' longer part of the query.
                     lblCurrentWhereClause.Text = WhereClausString
 
-                    Report.QueryString = SQLStringParam & " " & OrderByString & " " & GroupByString & " " & SQLString
+                    Report.QueryString = SQLStringParam & " " & SQLString & " " & GroupByString & " " & OrderByString
 
                 Else
                     Me.Report.QueryString = Me.Report.QueryString & " " & SQLString
@@ -426,8 +426,8 @@ Partial Public Class frmRun
             Dim Report As New Reporting.Gallanex.ReportDesigner.XtraReportACT
 
             Report.LoadLayout(Me.RepxFileName)
-            Me.Report.ReportPath = RepxFileName
-            Me.Report.CurrentDatabase = CurrentDatabase
+            Report.ReportPath = RepxFileName
+            Report.CurrentDatabase = CurrentDatabase
             CType(Report, DevExpress.XtraReports.UI.XtraReportBase).Bands(DevExpress.XtraReports.UI.BandKind.Detail).Visible = (Not chkHideDetails.Checked)
             Report.CurrentConnectionString = Me.CurrentConnectionString
 
@@ -481,7 +481,7 @@ Partial Public Class frmRun
                     ' CreateDocument must come after all settings are copied, or the preview would
                     ' not reflect them.
                     PrintControl1.PrintingSystem = Report.PrintingSystem
-                    Me.Report.PrintingSystem.SetCommandVisibility(CType(1, PrintingSystemCommand), DevExpress.XtraPrinting.CommandVisibility.All)
+                    Report.PrintingSystem.SetCommandVisibility(CType(1, PrintingSystemCommand), DevExpress.XtraPrinting.CommandVisibility.All)
                     Report.CurrentDatabase = CurrentDatabase
                     Report.CreateDocument()
                     uiPanelFilterContainer.Visible = False

@@ -38,8 +38,8 @@ Partial Public Class frmRun
             Dim RepX As New XtraReportACT
             RepX.LoadLayout(Me.RepxFileName)
 
-            Report.ReportPath = Me.RepxFileName
-            Report.CurrentDatabase = Me.CurrentDatabase
+            RepX.ReportPath = Me.RepxFileName
+            RepX.CurrentDatabase = Me.CurrentDatabase
             ' Detail hiding is applied to RepX only, so it is written back to the layout file when
             ' criteria are saved.
             RepX.Bands(BandKind.Detail).Visible = Not Me.chkHideDetails.Checked
