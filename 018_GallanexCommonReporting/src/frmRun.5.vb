@@ -23,8 +23,10 @@ Partial Public Class frmRun
                 Dim strResult As String = ""
 
 
-                ' Every brick is read as a TextBrick; its text becomes the bookmark caption.
-                strResult = CType(brickPagePair.Brick, DevExpress.XtraPrinting.TextBrick).Text
+                ' Only TextBricks are mapped; the text becomes the bookmark caption.
+                Dim textBrick As DevExpress.XtraPrinting.TextBrick = TryCast(brickPagePair.Brick, DevExpress.XtraPrinting.TextBrick)
+                If textBrick Is Nothing Then Continue For
+                strResult = textBrick.Text
                 Dim node As New DevExpress.XtraPrinting.BookmarkNode(strResult, brickPagePair.Brick, brickPagePair.Page)
                 document.BookmarkNodes.Add(node)
             Next
