@@ -74,7 +74,7 @@ Public Class frmRunAdministrator
         Set(ByVal Value As String)
             If Value <> String.Empty Then
                 txtSMTPPort.Text = Value
-            Else : txtSMTPPort.Text = 80
+            Else : txtSMTPPort.Text = "25"
             End If
         End Set
     End Property

@@ -174,8 +174,8 @@ Public Class frmAutomationEmail
             If Not Value = String.Empty Then
                 txtSMTPPort.Text = Value
             Else
-                ' An empty port becomes "80".
-                txtSMTPPort.Text = 80
+                ' An empty port becomes "25".
+                txtSMTPPort.Text = "25"
             End If
         End Set
     End Property
