@@ -36,17 +36,18 @@ Public Class frmSQLString
             ' query cannot run.
             DT = Data.GetDataTable(Me.CurrentConnectionString, Me.RichTextBox1.Text, "ACTData")
             If ShowCount Then
-                MessageBox.Show("Query returned " & DT.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("Query returned " & DT.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             End If
 
             Return True
         Catch er As OleDb.OleDbException
-            Throw er
+            MessageBox.Show(er.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
+            Global.Gallanex.Common.Utilities.LogError.Write(er, "uiBtnView_Click")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnView_Click")
         End Try
-        ' Reached only after a non-OleDb exception.
+        ' Reached only after an exception.
         Return False
 
     End Function

@@ -32,7 +32,7 @@ Public Class frmSQLString
             Dim dtACTData As New Data.DataTable
             dtACTData = Data.GetDataTable(CurrentConnectionString, RichTextBox1.Text, "ACTData")
             If ShowCount Then
-                MessageBox.Show("Query returned " & dtACTData.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Query returned " & dtACTData.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             Return True
         Catch ex As OleDbException
