@@ -25,6 +25,7 @@ Public Class frmSelectuser
 
     Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         ' Same result as the Select button.
+        If e.RowIndex < 0 Then Return
         Me.DialogResult = Windows.Forms.DialogResult.Yes
         Me.Close()
     End Sub
