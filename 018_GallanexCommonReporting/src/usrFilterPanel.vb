@@ -333,8 +333,8 @@ Partial Public Class usrFilterPanel
     End Sub
     ''' <summary>
     ''' Replaces Report.DataSource with a fresh fetch before showing the raw grid. Without a
-    ''' TableInfo, the report's QueryTableName picks the table. Any exception is logged and rethrown
-    ''' to the caller.
+    ''' TableInfo, the report's QueryTableName picks the table. Any exception is logged and shown
+    ''' to the user.
     ''' </summary>
     Private Sub uiBtnView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnView.Click
         Try
@@ -351,7 +351,7 @@ Partial Public Class usrFilterPanel
             RawDataGridForm.ShowDialog()
         Catch ex As Exception
             LogError.Write(ex, "uiBtnView_Click")
-            Throw ex
+            MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
 
@@ -360,8 +360,8 @@ Partial Public Class usrFilterPanel
             ' Dropping the root table makes UpdatePanelUI call RetrieveStructure, so columns are
             ' rebuilt from the data instead of the saved layout.
             GridEX.RootTable = Nothing
-            UpdateFilterEditor1()
             UpdatePanelUI()
+            UpdateFilterEditor1()
         Catch ex As Exception
             LogError.Write(ex, "uiBtnClearCirteria_Click")
         End Try
@@ -435,7 +435,7 @@ Partial Public Class usrFilterPanel
                 Dim booSQLAdded As Boolean = True
                 For Each strArrayColumn As String In Split(SelectColumns, ",")
 
-                    If strArrayColumn.Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) Or strArrayColumn.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or strArrayColumn.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
+                    If strArrayColumn.Trim.EndsWith(e.FilterCondition.Field.DataMember.ToUpper.Trim) Or strArrayColumn.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or strArrayColumn.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
                         If strArrayColumn.Contains("[GROUP]") Then
                             strArrayColumn = strArrayColumn.Replace("[GROUP]", "GROUP")
                         End If
@@ -527,7 +527,7 @@ Partial Public Class usrFilterPanel
                         Report.QueryString &= " WHERE " & GetFilterCondition(FilterEditor1.FilterCondition)
                     Else
                         FilterString = ""
-                        Report.QueryString = GetFilterCondition(FilterEditor1.FilterCondition)
+                        Report.QueryString = Report.QueryString.Substring(0, Report.QueryString.LastIndexOf("WHERE ")) & "WHERE " & GetFilterCondition(FilterEditor1.FilterCondition)
 
                     End If
 
@@ -547,7 +547,11 @@ Partial Public Class usrFilterPanel
                     End Using
                     Using objReader = New StreamReader(strFilePath)
 
-                        TableInfo.FilterEditor = objReader.ReadToEnd
+                        If TableInfo IsNot Nothing Then
+                            TableInfo.FilterEditor = objReader.ReadToEnd
+                        Else
+                            Report.QueryFilterEditor = objReader.ReadToEnd
+                        End If
                     End Using
                     If System.IO.File.Exists(strFilePath) Then
                         System.IO.File.Delete(strFilePath)
@@ -557,10 +561,14 @@ Partial Public Class usrFilterPanel
                     LogError.Write(ex, "Me.TableInfo.FilterEditor =objReader.ReadToEnd")
                 End Try
                 ' Report.QueryFilterEditor holds the same layout text as TableInfo.FilterEditor.
-                Report.QueryFilterEditor = TableInfo.FilterEditor
+                If TableInfo IsNot Nothing Then
+                    Report.QueryFilterEditor = TableInfo.FilterEditor
+                End If
             Else
-                TableInfo.FilterString = String.Empty
-                TableInfo.FilterEditor = String.Empty
+                If TableInfo IsNot Nothing Then
+                    TableInfo.FilterString = String.Empty
+                    TableInfo.FilterEditor = String.Empty
+                End If
                 Report.QueryFilterEditor = String.Empty
                 If Not Report.QueryString.ToUpper.IndexOf(" WHERE ") = -1 Then
                     Dim newQueryString As String = Report.QueryString.Substring(0, Report.QueryString.ToUpper.IndexOf(" WHERE "))
@@ -720,12 +728,12 @@ Partial Public Class usrFilterPanel
                                 FilterString &= "(" & "CONVERT(" & Chr(34) & "varchar" & Chr(34) & "(8)," & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ", 112) <= " & "'" & FilterCondition.Value1.Year.ToString & FilterCondition.Value1.Month.ToString.PadLeft(2, "0") & FilterCondition.Value1.Day.ToString.PadLeft(2, "0") & "')"
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
-                            ' Date Between compares the raw column against yyyy/MM/dd literals
-                            ' without CONVERT. When either value is missing, nothing is added for
+                            ' Date Between compares the column's day (CONVERT style 112) against
+                            ' yyyyMMdd literals. When either value is missing, nothing is added for
                             ' this condition.
                             If Not FilterCondition.Value1 Is Nothing Then
                                 If Not FilterCondition.Value2 Is Nothing Then
-                                    FilterString &= " (" & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " BETWEEN '" & CType(FilterCondition.Value1, Date).ToString("yyyy/MM/dd") & "' AND '" & CType(FilterCondition.Value2, Date).ToString("yyyy/MM/dd") & "' ) "
+                                    FilterString &= " (CONVERT(""varchar""(8)," & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ", 112) BETWEEN '" & CType(FilterCondition.Value1, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & CType(FilterCondition.Value2, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' ) "
                                 Else
                                 End If
                             End If
@@ -756,40 +764,40 @@ Partial Public Class usrFilterPanel
                         If FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.BeginsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " , 'System.String') like " & "'" & value1.Replace("'", "''") & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ") like " & "'" & value1 & "%'"
                                 Case Else
-                                    FilterString &= " like " & "'" & value1.Replace("'", "''") & "%'"
+                                    FilterString &= " like " & "'" & value1 & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.EndsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " , 'System.String') = " & "'%" & value1.Replace("'", "''") & "'"
+                                    FilterString = " CONVERT(varchar(max), " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ") like " & "'%" & value1 & "'"
                                 Case Else
-                                    FilterString &= " like " & "'%" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " like " & "'%" & value1 & "'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Contains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " , 'System.String') = " & "'%" & value1.Replace("'", "''") & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ") like " & "'%" & value1 & "%'"
                                 Case Else
-                                    FilterString &= " like " & "'%" & value1.Replace("'", "''") & "%'"
+                                    FilterString &= " like " & "'%" & value1 & "%'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotContains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " <> '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " <> '" & value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " , 'System.String') <> " & "'%" & value1.Replace("'", "''") & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & ") not like " & "'%" & value1 & "%'"
                                 Case Else
-                                    FilterString &= " not like " & "'%" & value1.Replace("'", "''") & "%'"
+                                    FilterString &= " not like " & "'%" & value1 & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Equal Then
                             ' An Equal with no value falls back to the editor's own text for the
@@ -805,33 +813,33 @@ Partial Public Class usrFilterPanel
                             If value1 = "" Then
                                 FilterString = FilterCondition.ToString
                             Else
-                                FilterString &= "<> '" & value1.Replace("'", "''") & "'"
+                                FilterString &= "<> '" & value1 & "'"
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThan Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case Else
                                     If value1 = "" Then
                                         FilterString = FilterCondition.ToString
                                     Else
-                                        FilterString &= " > '" & value1.Replace("'", "''") & "'"
+                                        FilterString &= " > '" & value1 & "'"
                                     End If
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThanOrEqualTo Then
                             If value1 = "" Then
                                 FilterString = FilterCondition.ToString
                             Else
-                                FilterString &= " >= '" & value1.Replace("'", "''") & "'"
+                                FilterString &= " >= '" & value1 & "'"
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThan Then
                             If value1 = "" Then
                                 FilterString = FilterCondition.ToString
                             Else
-                                FilterString &= " < '" & value1.Replace("'", "''") & "'"
+                                FilterString &= " < '" & value1 & "'"
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
-                            FilterString &= " <= '" & value1.Replace("'", "''") & "'"
+                            FilterString &= " <= '" & value1 & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Or FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsEmpty Then
                             ' Decimal IsNull/IsEmpty is written as "<= '0'", so zero and negative
                             ' amounts count as empty. Other types use isnull(col,'')='', so NULL
@@ -857,17 +865,17 @@ Partial Public Class usrFilterPanel
                             ' first value.
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case Else
-                                    FilterString &= " >= '" & value1.Replace("'", "''") & "' AND " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " <= '" & value2.Replace("'", "''") & "'"
+                                    FilterString &= " >= '" & value1 & "' AND " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " <= '" & value2 & "'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
-                            ' NotBetween is written as col <= v1 OR col >= v2.
+                            ' NotBetween is written as (col < v1 OR col > v2).
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString &= " = '" & value1.Replace("'", "''") & "'"
+                                    FilterString &= " = '" & value1 & "'"
                                 Case Else
-                                    FilterString &= " <= '" & value1.Replace("'", "''") & "' OR " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " >= '" & value2.Replace("'", "''") & "'"
+                                    FilterString = " (" & FilterString & " < '" & value1 & "' OR " & strColumnOwnerFullName & strColumnOwnerTrim & strColumnFullName & strColumnNameTrim & " > '" & value2 & "') "
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.[In] Then
                             ' The column text built so far is repeated for each value, so A and B
@@ -926,7 +934,9 @@ Partial Public Class usrFilterPanel
                         ' A child that yields an empty string is skipped together with its AND/OR.
                         ' This includes a child whose call hit the Catch.
                         If Not FilterString2 = "" Then
-                            FilterString &= " " & tmpcondition.LogicalOperator.ToString.ToUpper() & " "
+                            If Not FilterString = "" Then
+                                FilterString &= " " & tmpcondition.LogicalOperator.ToString.ToUpper() & " "
+                            End If
                             FilterString &= FilterString2
                         End If
 

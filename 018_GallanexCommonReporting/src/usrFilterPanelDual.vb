@@ -255,7 +255,7 @@ Partial Public Class usrFilterPanelDual
             f.ShowDialog()
         Catch ex As Exception
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnView_Click")
-            Throw ex
+            MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
 
@@ -387,7 +387,7 @@ Partial Public Class usrFilterPanelDual
                         Me.Report.QueryString = Me.Report.QueryString & " WHERE " & GetFilterCondition(Me.FilterEditor1.FilterCondition)
                     Else
                         Dim strTemp As String = ""
-                        Me.Report.QueryString = GetFilterCondition(Me.FilterEditor1.FilterCondition)
+                        Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.LastIndexOf("WHERE ")) & "WHERE " & GetFilterCondition(Me.FilterEditor1.FilterCondition)
                     End If
 
                 End If
@@ -398,16 +398,22 @@ Partial Public Class usrFilterPanelDual
                         Me.GridEX.SaveLayoutFile(objStream)
                     End Using
                     Using objReader As New System.IO.StreamReader(TempFileName)
-                        Me.TableInfo.FilterEditor = objReader.ReadToEnd
+                        If Not Me.TableInfo Is Nothing Then
+                            Me.TableInfo.FilterEditor = objReader.ReadToEnd
+                        Else
+                            Me.Report.QueryFilterEditor = objReader.ReadToEnd
+                        End If
                     End Using
                     If System.IO.File.Exists(TempFileName) Then System.IO.File.Delete(TempFileName)
                 Catch ex As Exception
                     Global.Gallanex.Common.Utilities.LogError.Write(ex, "Me.TableInfo.FilterEditor =objReader.ReadToEnd")
                 End Try
-                Me.Report.QueryFilterEditor = Me.TableInfo.FilterEditor
+                If Not Me.TableInfo Is Nothing Then Me.Report.QueryFilterEditor = Me.TableInfo.FilterEditor
             Else
-                Me.TableInfo.FilterString = String.Empty
-                Me.TableInfo.FilterEditor = String.Empty
+                If Not Me.TableInfo Is Nothing Then
+                    Me.TableInfo.FilterString = String.Empty
+                    Me.TableInfo.FilterEditor = String.Empty
+                End If
                 Me.Report.QueryFilterEditor = String.Empty
             End If
             RaiseEvent TableInfoChanged(Me.TableInfo, New System.EventArgs)
@@ -523,57 +529,57 @@ Partial Public Class usrFilterPanelDual
                         If FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.BeginsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case TypeCode.Decimal
-                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') like '" & strValue.Replace("'", "''") & "%'"
+                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') like '" & strValue & "%'"
                                 Case Else
-                                    str = str & " like '" & strValue.Replace("'", "''") & "%'"
+                                    str = str & " like '" & strValue & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.EndsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case TypeCode.Decimal
-                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') = '%" & strValue.Replace("'", "''") & "'"
+                                    str = " CONVERT(varchar(max), " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & ") like '%" & strValue & "'"
                                 Case Else
-                                    str = str & " like '%" & strValue.Replace("'", "''") & "'"
+                                    str = str & " like '%" & strValue & "'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Contains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case TypeCode.Decimal
-                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') = '%" & strValue.Replace("'", "''") & "%'"
+                                    str = " CONVERT(varchar(max), " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & ") like '%" & strValue & "%'"
                                 Case Else
-                                    str = str & " like '%" & strValue.Replace("'", "''") & "%'"
+                                    str = str & " like '%" & strValue & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotContains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " <> '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " <> '" & strValue & "'"
                                 Case TypeCode.Decimal
-                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') <> '%" & strValue.Replace("'", "''") & "%'"
+                                    str = " CONVERT(varchar(max), " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & ") not like '%" & strValue & "%'"
                                 Case Else
-                                    str = str & " not like '%" & strValue.Replace("'", "''") & "%'"
+                                    str = str & " not like '%" & strValue & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Equal Then
                             str = str & "='" & strValue & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotEqual Then
-                            str = str & "<> '" & strValue.Replace("'", "''") & "'"
+                            str = str & "<> '" & strValue & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThan Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case Else
-                                    str = str & " > '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " > '" & strValue & "'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThanOrEqualTo Then
-                            str = str & " >= '" & strValue.Replace("'", "''") & "'"
+                            str = str & " >= '" & strValue & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThan Then
-                            str = str & " < '" & strValue.Replace("'", "''") & "'"
+                            str = str & " < '" & strValue & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
-                            str = str & " <= '" & strValue.Replace("'", "''") & "'"
+                            str = str & " <= '" & strValue & "'"
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Or FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsEmpty Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Decimal
@@ -592,16 +598,16 @@ Partial Public Class usrFilterPanelDual
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case Else
-                                    str = str & " >= '" & strValue.Replace("'", "''") & "' AND " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " <= '" & strValue2.Replace("'", "''") & "'"
+                                    str = str & " >= '" & strValue & "' AND " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " <= '" & strValue2 & "'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    str = str & " = '" & strValue.Replace("'", "''") & "'"
+                                    str = str & " = '" & strValue & "'"
                                 Case Else
-                                    str = str & " <= '" & strValue.Replace("'", "''") & "' OR " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " >= '" & strValue2.Replace("'", "''") & "'"
+                                    str = " (" & str & " < '" & strValue & "' OR " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " > '" & strValue2 & "') "
                             End Select
                         ElseIf FilterCondition.ConditionOperator = 16 Then
                             Dim tmpStr As String = str
@@ -641,7 +647,7 @@ Partial Public Class usrFilterPanelDual
                                 strTemp += GetFilterCondition(con)
                                 If con.Conditions.Count > 0 Then strTemp += ")"
                                 If Not strTemp = "" Then
-                                    str = str & " " & con.LogicalOperator.ToString.ToUpper & " "
+                                    If Not str = "" Then str = str & " " & con.LogicalOperator.ToString.ToUpper & " "
                                     str = str & strTemp
                                 End If
                             Next

@@ -430,7 +430,7 @@ Public Class usrFilterPanel
                     Else
                         Dim strBeforeWhere As String = ""
 
-                        Me.Report.QueryString = GetFilterCondition(Me.FilterEditor1.FilterCondition)
+                        Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.LastIndexOf("WHERE ")) & "WHERE " & GetFilterCondition(Me.FilterEditor1.FilterCondition)
                     End If
                 End If
                 Me.GridEX.RootTable.FilterCondition = Me.FilterEditor1.FilterCondition
@@ -444,7 +444,11 @@ Public Class usrFilterPanel
 
 
                     Using objReader As New StreamReader(strPath)
-                        Me.TableInfo.FilterEditor = objReader.ReadToEnd
+                        If Me.TableInfo IsNot Nothing Then
+                            Me.TableInfo.FilterEditor = objReader.ReadToEnd
+                        Else
+                            Me.Report.QueryFilterEditor = objReader.ReadToEnd
+                        End If
                     End Using
                     If File.Exists(strPath) Then
                         File.Delete(strPath)
@@ -452,10 +456,14 @@ Public Class usrFilterPanel
                 Catch ex As Exception
                     LogError.Write(ex, "Me.TableInfo.FilterEditor =objReader.ReadToEnd")
                 End Try
-                Me.Report.QueryFilterEditor = Me.TableInfo.FilterEditor
+                If Me.TableInfo IsNot Nothing Then
+                    Me.Report.QueryFilterEditor = Me.TableInfo.FilterEditor
+                End If
             Else
-                TableInfo.FilterString = String.Empty
-                TableInfo.FilterEditor = String.Empty
+                If TableInfo IsNot Nothing Then
+                    TableInfo.FilterString = String.Empty
+                    TableInfo.FilterEditor = String.Empty
+                End If
                 Me.Report.QueryFilterEditor = String.Empty
             End If
 
@@ -606,40 +614,40 @@ Public Class usrFilterPanel
                         If FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.BeginsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') like '" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') like '" & Value1 & "%'"
                                 Case Else
-                                    FilterString = FilterString & " like '" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = FilterString & " like '" & Value1 & "%'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.EndsWith Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') = '%" & Value1.Replace("'", "''") & "'"
+                                    FilterString = " CONVERT(varchar(max), " & Query & "[" & TableFieldResource & "]) like '%" & Value1 & "'"
                                 Case Else
-                                    FilterString = FilterString & " like '%" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " like '%" & Value1 & "'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Contains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') = '%" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & Query & "[" & TableFieldResource & "]) like '%" & Value1 & "%'"
                                 Case Else
-                                    FilterString = FilterString & " like '%" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = FilterString & " like '%" & Value1 & "%'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotContains Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " <> '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " <> '" & Value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') <> '%" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & Query & "[" & TableFieldResource & "]) not like '%" & Value1 & "%'"
                                 Case Else
-                                    FilterString = FilterString & " not like '%" & Value1.Replace("'", "''") & "%'"
+                                    FilterString = FilterString & " not like '%" & Value1 & "%'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Equal Then
@@ -650,24 +658,24 @@ Public Class usrFilterPanel
                                 FilterString = FilterString & "=" & Value1
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotEqual Then
-                            FilterString = FilterString & "<> '" & Value1.Replace("'", "''") & "'"
+                            FilterString = FilterString & "<> '" & Value1 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThan Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case Else
-                                    FilterString = FilterString & " > '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " > '" & Value1 & "'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThanOrEqualTo Then
-                            FilterString = FilterString & " >= '" & Value1.Replace("'", "''") & "'"
+                            FilterString = FilterString & " >= '" & Value1 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThan Then
-                            FilterString = FilterString & " < '" & Value1.Replace("'", "''") & "'"
+                            FilterString = FilterString & " < '" & Value1 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
-                            FilterString = FilterString & " <= '" & Value1.Replace("'", "''") & "'"
+                            FilterString = FilterString & " <= '" & Value1 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Or _
                         FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsEmpty Then
@@ -691,17 +699,17 @@ Public Class usrFilterPanel
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case Else
-                                    FilterString = FilterString & " >= '" & Value1.Replace("'", "''") & "' AND " & Query & "[" & TableFieldResource & "]  <= '" & Value2.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " >= '" & Value1 & "' AND " & Query & "[" & TableFieldResource & "]  <= '" & Value2 & "'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Boolean
-                                    FilterString = FilterString & " = '" & Value1.Replace("'", "''") & "'"
+                                    FilterString = FilterString & " = '" & Value1 & "'"
                                 Case Else
-                                    FilterString = FilterString & " <= '" & Value1.Replace("'", "''") & "' OR " & Query & "[" & TableFieldResource & "]  >= '" & Value2.Replace("'", "''") & "'"
+                                    FilterString = " (" & FilterString & " < '" & Value1 & "' OR " & Query & "[" & TableFieldResource & "]  > '" & Value2 & "') "
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.[In] Then
@@ -752,7 +760,7 @@ Public Class usrFilterPanel
                             StrConditionText = StrConditionText & ")"
                         End If
                         If StrConditionText <> "" Then
-                            FilterString = FilterString & " " & FilterConditionSub.LogicalOperator.ToString.ToUpper & " "
+                            If FilterString <> "" Then FilterString = FilterString & " " & FilterConditionSub.LogicalOperator.ToString.ToUpper & " "
                             FilterString = FilterString & StrConditionText
                         End If
                     Next

@@ -1,0 +1,89 @@
+Imports System.IO
+Imports System.Reflection
+Imports Gallanex.Common.Reporting
+Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
+Imports Janus.Windows.GridEX
+Imports Xunit
+
+Public Class ReportFormsMendsTests
+
+    ''' <summary>A condition of the criteria panel's filter editor (a grid condition, as the editor hands it on).</summary>
+    Private Class Condition
+        Inherits GridEXFilterCondition
+        Implements Janus.Data.IJanusCondition
+
+        Private ReadOnly Op As Janus.Data.ConditionOperator
+        Private Logical As Janus.Data.LogicalOperator
+
+        Public Sub New(ByVal Field As String, ByVal Op As Janus.Data.ConditionOperator, ByVal Value As String)
+            If Field IsNot Nothing Then Column = New GridEXColumn(Field) With {.DataTypeCode = TypeCode.String}
+            Me.Op = Op
+            Value1 = Value
+        End Sub
+
+        Private ReadOnly Property JField As GridEXColumn Implements Janus.Data.IJanusCondition.Field
+            Get
+                Return Column
+            End Get
+        End Property
+        Private ReadOnly Property JValue1 As Object Implements Janus.Data.IJanusCondition.Value1
+            Get
+                Return Value1
+            End Get
+        End Property
+        Private ReadOnly Property JValue2 As Object Implements Janus.Data.IJanusCondition.Value2
+            Get
+                Return Value2
+            End Get
+        End Property
+        Private ReadOnly Property JOperator As Janus.Data.ConditionOperator Implements Janus.Data.IJanusCondition.ConditionOperator
+            Get
+                Return Op
+            End Get
+        End Property
+        Private ReadOnly Property JConditions As ICollection Implements Janus.Data.IJanusCondition.Conditions
+            Get
+                Return Conditions
+            End Get
+        End Property
+        Private Property JLogical As Janus.Data.LogicalOperator Implements Janus.Data.IJanusCondition.LogicalOperator
+            Get
+                Return Logical
+            End Get
+            Set(ByVal value As Janus.Data.LogicalOperator)
+                Logical = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' A report's criteria of two conditions (a group, as the filter editor gives them: city is Riverton and
+    ''' company begins with Blue) become a filter its table's query runs with, selecting the one contact that
+    ''' meets both.
+    ''' </summary>
+    <Fact>
+    Public Sub CriteriaOfTwoConditionsFilterTheReportsRows()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportFormsMendsTests).Assembly.Location), "sample.xml"), File)
+        Dim Framework As New Act.Framework.ActFramework
+        Framework.LogOn(File, "Alex Reed", "")
+        Dim Query As String = "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY, CONTACT.COMPANYNAME FROM CONTACT"
+        Dim Report As New XtraReportACT With {.CurrentConnectionString = Framework.CurrentACTOLEDB2, .CurrentDatabase = Framework.CurrentDatabase, .QueryString = Query, .QueryTableName = "CONTACT"}
+        Dim Statistics As New ActiveDatabaseSoftware.ActiveQueryBuilder.QueryStatistics
+        For Each Name As String In {"CONTACT", "BUSINESS_CITY", "COMPANYNAME"}
+            Statistics.OutputColumns.Add(New ActiveDatabaseSoftware.ActiveQueryBuilder.OutputColumn With {.ColumnName = Name, .Expression = "CONTACT." & Name})
+        Next
+        Dim Info As New TableInfoClass(Framework.CurrentACTOLEDB2, "OleDb.OleDbDataAdapter", Query, "CONTACT", "")
+
+        Using Panel As New usrFilterPanel(Framework.CurrentACTOLEDB2, Report, Info, Statistics)
+            Dim Criteria As New Condition(Nothing, Janus.Data.ConditionOperator.Equal, Nothing)
+            Criteria.Conditions.Add(New Condition("BUSINESS_CITY", Janus.Data.ConditionOperator.Equal, "Riverton"))
+            Criteria.Conditions.Add(New Condition("COMPANYNAME", Janus.Data.ConditionOperator.BeginsWith, "Blue"))
+            Dim Editor = CType(GetType(usrFilterPanel).GetProperty("FilterEditor1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Panel), Janus.Windows.FilterEditor.FilterEditor)
+            Editor.FilterCondition = Criteria
+        End Using
+
+        Dim Rows As DataTable = Data.GetDataTable(Framework.CurrentACTOLEDB2, Query & " WHERE " & Info.FilterString, "CONTACT")
+        Assert.Equal({"Lee Carter"}, Rows.Rows.Cast(Of DataRow).Select(Function(R) R("CONTACT").ToString()).ToArray())
+    End Sub
+End Class
