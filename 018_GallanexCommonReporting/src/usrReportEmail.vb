@@ -91,12 +91,13 @@ Public Class usrReportEmail
 
     Private Sub btnTo_Click(sender As Object, e As EventArgs) Handles btnTo.Click
         Try
-            Dim frm As New frmSelectuser(Report.CurrentConnectionString)
-            If frm.ShowDialog = DialogResult.Yes Then
-                ' The separator is added only when the field already holds addresses, so two picks
-                ' give "a@x;b@y".
-                txtToCombined.Text = txtToCombined.Text + IIf(txtToCombined.Text.Length > 0, ";", "") + frm.GetEmail()
-            End If
+            Using frm As New frmSelectuser(Report.CurrentConnectionString)
+                If frm.ShowDialog = DialogResult.Yes Then
+                    ' The separator is added only when the field already holds addresses, so two picks
+                    ' give "a@x;b@y".
+                    txtToCombined.Text = txtToCombined.Text + IIf(txtToCombined.Text.Length > 0, ";", "") + frm.GetEmail()
+                End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "btnTo_Click")
         End Try
@@ -104,10 +105,11 @@ Public Class usrReportEmail
 
     Private Sub btncc_Click(sender As Object, e As EventArgs) Handles btncc.Click
         Try
-            Dim frm As New frmSelectuser(Report.CurrentConnectionString)
-            If frm.ShowDialog = DialogResult.Yes Then
-                txtCcCombined.Text = txtCcCombined.Text + IIf(txtCcCombined.Text.Length > 0, ";", "") + frm.GetEmail()
-            End If
+            Using frm As New frmSelectuser(Report.CurrentConnectionString)
+                If frm.ShowDialog = DialogResult.Yes Then
+                    txtCcCombined.Text = txtCcCombined.Text + IIf(txtCcCombined.Text.Length > 0, ";", "") + frm.GetEmail()
+                End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "btncc_Click")
         End Try
