@@ -345,7 +345,7 @@ Public Class usrReportOptions
                     If cboOutputTypes.SelectedValue = ExportOptions.AutoActionOutputType.XLSX Then
                         StartUpRow("actionoutputfilename") = Computer.JustPath(Me.Report.ReportPath) & "\" & Computer.JustFileNameNoExt(Me.Report.ReportPath) & ".xlsx"
                     Else
-                        StartUpRow("actionoutputfilename") = Computer.JustPath(Me.Report.ReportPath) & "\" & Computer.JustFileNameNoExt(Me.Report.ReportPath) & ".pdf"
+                        StartUpRow("actionoutputfilename") = Computer.JustPath(Me.Report.ReportPath) & "\" & Computer.JustFileNameNoExt(Me.Report.ReportPath) & ".html"
                     End If
                 End If
             End If
