@@ -306,9 +306,9 @@ Public Class usrListDataTables
                         ' ORDER BY a".
                         Dim A1 As String = QueryStringOriginal.Substring(0, QueryStringOriginal.ToUpper.IndexOf("ORDER BY "))
                         Dim A2 As String = QueryStringOriginal.Substring(QueryStringOriginal.ToUpper.IndexOf("ORDER BY "))
-                        ' Contains looks for " WHERE" anywhere in the text before ORDER BY. One
-                        ' inside a subquery also switches the join word to AND.
-                        If A1.ToUpper.Contains(" WHERE") Then
+                        ' Only a " WHERE" outside parentheses before ORDER BY switches the join
+                        ' word to AND.
+                        If OuterWhereIndex(A1) > -1 Then
                             Report.QueryString = A1 + " AND " + RepFilterString + " " + A2
                         Else
                             Report.QueryString = A1 + " WHERE " + RepFilterString + " " + A2
@@ -324,20 +324,10 @@ Public Class usrListDataTables
                             ' For example, "SELECT a FROM T UNION SELECT a FROM U" with "a=1"
                             ' becomes "SELECT a FROM T UNION SELECT a FROM U WHERE a=1".
                             If Me.Report.UnionReplaceAllCriteria = False Then
-                                sArray(sArray.Length - 1) = sArray(sArray.Length - 1) + " WHERE " + RepFilterString
+                                sArray(sArray.Length - 1) = AddFilterToPart(sArray(sArray.Length - 1), RepFilterString)
                             Else
                                 For i As Integer = 0 To sArray.Length - 1
-                                    If sArray(i).ToUpper.Contains(" WHERE") Then
-                                        sArray(i) = sArray(i) + " AND " + RepFilterString
-                                    Else
-                                        Dim A1 As String = sArray(i).Substring(0, sArray(i).ToUpper.LastIndexOf("GROUP BY "))
-                                        Dim A2 As String = sArray(i).Substring(sArray(i).ToUpper.LastIndexOf("GROUP BY "))
-                                        If A1.ToUpper.Contains(" WHERE") Then
-                                            sArray(i) = A1 + " AND " + RepFilterString + " " + A2
-                                        Else
-                                            sArray(i) = A1 + " WHERE " + RepFilterString + " " + A2
-                                        End If
-                                    End If
+                                    sArray(i) = AddFilterToPart(sArray(i), RepFilterString)
                                 Next
                             End If
                             Dim Query As String = String.Empty
@@ -389,7 +379,7 @@ Public Class usrListDataTables
                         If Split(QueryStringOriginal.ToString, "UNION ", -1, CompareMethod.Text).Length > 1 Then
                             Dim sArray() As String = Split(QueryStringOriginal.ToString, "UNION ", -1, CompareMethod.Text)
                             If Me.Report.UnionReplaceAllCriteria = False Then
-                                sArray(sArray.Length - 1) = sArray(sArray.Length - 1) + " WHERE " + RepFilterString
+                                sArray(sArray.Length - 1) = sArray(sArray.Length - 1) + IIf(sArray(sArray.Length - 1).ToUpper.Contains(" WHERE"), " AND ", " WHERE ").ToString + RepFilterString
                             Else
                                 For i As Integer = 0 To sArray.Length - 1
                                     If sArray(i).ToUpper.Contains(" WHERE") Then
@@ -423,12 +413,13 @@ Public Class usrListDataTables
                             Next
                             Report.QueryString = Query
                         Else
-                            If QueryStringOriginal.ToUpper.Contains(" WHERE") Then
+                            If OuterWhereIndex(QueryStringOriginal) > -1 Then
                                 ' The filter is appended only when the original query does not
                                 ' already contain it, ignoring case. Otherwise Report.QueryString
                                 ' keeps its current value.
                                 If QueryStringOriginal.ToUpper.Contains(RepFilterString.ToUpper) = False Then
-                                    Report.QueryString = QueryStringOriginal + " AND " + RepFilterString
+                                    Dim WhereEnd As Integer = OuterWhereIndex(QueryStringOriginal) + 6
+                                    Report.QueryString = QueryStringOriginal.Substring(0, WhereEnd) + " (" + QueryStringOriginal.Substring(WhereEnd) + ") AND " + RepFilterString
                                 End If
                             Else
                                 If QueryStringOriginal.ToUpper.Contains(RepFilterString.ToUpper) = False Then
@@ -455,6 +446,34 @@ Public Class usrListDataTables
             Utilities.LogError.Write(ex, "fltpnl_TableInfoChanged")
         End Try
     End Sub
+    ''' <summary>
+    ''' Index of the first " WHERE" outside parentheses, or -1.
+    ''' </summary>
+    Private Function OuterWhereIndex(ByVal sql As String) As Integer
+        Dim upper As String = sql.ToUpper
+        Dim depth As Integer = 0
+        For i As Integer = 0 To upper.Length - 1
+            If upper(i) = "("c Then
+                depth += 1
+            ElseIf upper(i) = ")"c Then
+                depth -= 1
+            ElseIf depth = 0 AndAlso String.CompareOrdinal(upper, i, " WHERE", 0, 6) = 0 Then
+                Return i
+            End If
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Adds the filter to one SELECT of a union, before its last GROUP BY if it has one.
+    ''' </summary>
+    Private Function AddFilterToPart(ByVal part As String, ByVal FilterString As String) As String
+        Dim groupIndex As Integer = part.ToUpper.LastIndexOf("GROUP BY ")
+        If groupIndex = -1 Then groupIndex = part.Length
+        Dim A1 As String = part.Substring(0, groupIndex)
+        Return A1 + IIf(A1.ToUpper.Contains(" WHERE"), " AND ", " WHERE ").ToString + FilterString + " " + part.Substring(groupIndex)
+    End Function
+
     Private Function LoadQuery(ByVal q As SubQuery, ByVal FilterString As String) As TreeNode
         Dim strOut As String
         For i As Integer = 0 To q.SubQueryCount - 1

@@ -317,9 +317,9 @@ Public Class usrListDataTables
                         Dim BeforeStuff As String = QueryStringOriginal.Substring(0, QueryStringOriginal.ToUpper.IndexOf("ORDER BY "))
                         Dim AfterStuff As String = QueryStringOriginal.Substring(QueryStringOriginal.ToUpper.IndexOf("ORDER BY "))
 
-                        ' Any " WHERE" before ORDER BY counts, including one inside a subquery,
-                        ' and then the filter is joined with AND.
-                        If BeforeStuff.ToUpper.Contains(" WHERE") Then
+                        ' Only a " WHERE" outside parentheses before ORDER BY counts, and then
+                        ' the filter is joined with AND.
+                        If OuterWhereIndex(BeforeStuff) > -1 Then
                             Me.Report.QueryString = BeforeStuff & " AND " & FilterString & " " & AfterStuff
                         Else
                             Me.Report.QueryString = BeforeStuff & " WHERE " & FilterString & " " & AfterStuff
@@ -334,14 +334,10 @@ Public Class usrListDataTables
                             ' When this is False, only the last SELECT of the union gets the
                             ' filter. When it is True, every SELECT gets it.
                             If Me.Report.UnionReplaceAllCriteria = False Then
-                                QueryStringSplit(QueryStringSplit.Length - 1) = QueryStringSplit(QueryStringSplit.Length - 1) + " WHERE " + FilterString
+                                QueryStringSplit(QueryStringSplit.Length - 1) = AddFilterToPart(QueryStringSplit(QueryStringSplit.Length - 1), FilterString)
                             Else
                                 For i As Integer = 0 To QueryStringSplit.Length - 1
-                                    If QueryStringSplit(i).ToUpper.Contains(" WHERE") Then
-                                        QueryStringSplit(i) = QueryStringSplit(i) & " AND " & FilterString
-                                    Else
-                                        QueryStringSplit(i) = QueryStringSplit(i) & " WHERE " & FilterString
-                                    End If
+                                    QueryStringSplit(i) = AddFilterToPart(QueryStringSplit(i), FilterString)
                                 Next
                             End If
                             Dim newQueryString As String = String.Empty
@@ -399,7 +395,7 @@ Public Class usrListDataTables
                         If Split(QueryStringOriginal.ToString, "UNION ", -1, CompareMethod.Text).Length > 1 Then
                             Dim QueryStringSplit() As String = Split(QueryStringOriginal.ToString, "UNION ", -1, CompareMethod.Text)
                             If Me.Report.UnionReplaceAllCriteria = False Then
-                                QueryStringSplit(QueryStringSplit.Length - 1) = QueryStringSplit(QueryStringSplit.Length - 1) + " WHERE " + FilterString
+                                QueryStringSplit(QueryStringSplit.Length - 1) = QueryStringSplit(QueryStringSplit.Length - 1) & IIf(QueryStringSplit(QueryStringSplit.Length - 1).ToUpper.Contains(" WHERE"), " AND ", " WHERE ").ToString & FilterString
                             Else
                                 For i As Integer = 0 To QueryStringSplit.Length - 1
                                     If QueryStringSplit(i).ToUpper.Contains(" WHERE") Then
@@ -439,8 +435,9 @@ Public Class usrListDataTables
                             Next
 
                             Me.Report.QueryString = newQueryString
-                        ElseIf QueryStringOriginal.ToUpper.Contains(" WHERE") Then
-                            Me.Report.QueryString = QueryStringOriginal & " AND " & FilterString
+                        ElseIf OuterWhereIndex(QueryStringOriginal) > -1 Then
+                            Dim WhereEnd As Integer = OuterWhereIndex(QueryStringOriginal) + 6
+                            Me.Report.QueryString = QueryStringOriginal.Substring(0, WhereEnd) & " (" & QueryStringOriginal.Substring(WhereEnd) & ") AND " & FilterString
                         Else
                             Me.Report.QueryString = QueryStringOriginal & " WHERE " & FilterString
                         End If
@@ -461,6 +458,34 @@ Public Class usrListDataTables
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Index of the first " WHERE" outside parentheses, or -1.
+    ''' </summary>
+    Private Function OuterWhereIndex(ByVal sql As String) As Integer
+        Dim upper As String = sql.ToUpper
+        Dim depth As Integer = 0
+        For i As Integer = 0 To upper.Length - 1
+            If upper(i) = "("c Then
+                depth += 1
+            ElseIf upper(i) = ")"c Then
+                depth -= 1
+            ElseIf depth = 0 AndAlso String.CompareOrdinal(upper, i, " WHERE", 0, 6) = 0 Then
+                Return i
+            End If
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Adds the filter to one SELECT of a union, before its last GROUP BY if it has one.
+    ''' </summary>
+    Private Function AddFilterToPart(ByVal part As String, ByVal FilterString As String) As String
+        Dim groupIndex As Integer = part.ToUpper.LastIndexOf("GROUP BY ")
+        If groupIndex = -1 Then groupIndex = part.Length
+        Dim BeforeStuff As String = part.Substring(0, groupIndex)
+        Return BeforeStuff & IIf(BeforeStuff.ToUpper.Contains(" WHERE"), " AND ", " WHERE ").ToString & FilterString & " " & part.Substring(groupIndex)
+    End Function
 
     Private Function LoadQuery(ByVal q As ActiveDatabaseSoftware.ActiveQueryBuilder.SubQuery, ByVal FilterString As String) As System.Windows.Forms.TreeNode
         Dim s As String
