@@ -140,7 +140,7 @@ Public Class Data
                                     dt = GetDataTableSchemaOnly(CurrentConnectionString, QueryString, QueryTableName)
                                     ds.Tables.Add(dt)
                                 Catch ex As Exception
-                                    CleanQueryString(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString, QueryTableName, QueryBuilder1, CurrentCounter + 1)
+                                    Return CleanQueryString(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString, QueryTableName, QueryBuilder1, CurrentCounter + 1)
                                 End Try
                             End If
 
@@ -406,9 +406,9 @@ Public Class Data
                     ElseIf FieldName = "Address1and2" Then
                         Return MyRecordDT.Rows(0)("ADDRESS_1").ToString & " " & MyRecordDT.Rows(0)("ADDRESS_2").ToString
                     ElseIf FieldName = "CityStateandZip" Then
-                        If MyRecordDT.Columns("ZIP_CODE") IsNot Nothing Then
+                        If MyRecordDT.Columns("ZIP_CODE") IsNot Nothing AndAlso Not IsDBNull(MyRecordDT.Rows(0)("ZIP_CODE")) Then
                             Return MyRecordDT.Rows(0)("CITY").ToString & ", " & MyRecordDT.Rows(0)("State").ToString & " " & MyRecordDT.Rows(0)("ZIP_CODE").ToString
-                        ElseIf MyRecordDT.Columns("POSTAL_CODE") IsNot Nothing Then
+                        ElseIf MyRecordDT.Columns("POSTAL_CODE") IsNot Nothing AndAlso Not IsDBNull(MyRecordDT.Rows(0)("POSTAL_CODE")) Then
                             Return MyRecordDT.Rows(0)("CITY").ToString & ", " & MyRecordDT.Rows(0)("State").ToString & " " & MyRecordDT.Rows(0)("POSTAL_CODE").ToString
                         End If
                     End If
@@ -588,15 +588,15 @@ Public Class Data
                                                     ' none.
                                                 Case TableInfoClass.RelationParentFilterEnum.includeall
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) > 0"
                                                     Else
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) > 0"
                                                     End If
                                                 Case TableInfoClass.RelationParentFilterEnum.onlyunrelated
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) = 0"
                                                     Else
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) = 0"
                                                     End If
                                             End Select
                                         Catch ex As Exception
@@ -721,15 +721,15 @@ Public Class Data
                                                     ' none.
                                                 Case TableInfoClass.RelationParentFilterEnum.includeall
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) > 0"
                                                     Else
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) > 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) > 0"
                                                     End If
                                                 Case TableInfoClass.RelationParentFilterEnum.onlyunrelated
                                                     If ds.Tables(T.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) = 0"
                                                     Else
-                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & T.TableName & ").EDIT_DATE) = 0"
+                                                        ds.Tables(T.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(T.AliasName = String.Empty, T.TableName, T.AliasName) & ").EDIT_DATE) = 0"
                                                     End If
                                             End Select
                                         Catch ex As Exception
@@ -779,7 +779,7 @@ Public Class Data
                     Dim DoAdd As Boolean = True
                     DoAdd = Global.Gallanex.Common.Reporting.Data.AddFieldinSQLSelect(TableName.ToUpper, col("FUNCTIONCOLUMN").ToString)
                     If col("ACTDATATYPE").ToString.ToUpper = "KEYID" Then
-                        If col("DISPLAYNAME").ToString.ToUpper <> col("FUNCTIONCOLUMN").ToString.ToUpper Or col("FUNCTIONCOLUMN").ToString.ToUpper.StartsWith(col("DISPLAYNAME").ToString.ToUpper) Then
+                        If col("DISPLAYNAME").ToString.ToUpper <> col("FUNCTIONCOLUMN").ToString.ToUpper AndAlso Not col("FUNCTIONCOLUMN").ToString.ToUpper.StartsWith(col("DISPLAYNAME").ToString.ToUpper) Then
                             DoAdd = False
                         End If
                     End If

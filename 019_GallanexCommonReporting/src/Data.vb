@@ -88,7 +88,7 @@ Public Class Data
                                 rpTable = GetDataTableSchemaOnly(CurrentConnectionString, QueryString, QueryTableName)
                                 dsReport.Tables.Add(rpTable)
                             Catch ex As Exception
-                                CleanQueryString(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString, QueryTableName, QueryBuilder1, CurrentCounter + 1)
+                                Return CleanQueryString(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString, QueryTableName, QueryBuilder1, CurrentCounter + 1)
                             End Try
                         End If
 
@@ -151,7 +151,7 @@ Public Class Data
     End Function
 
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal sSelectCommand As String, ByVal TableName As String) As DataTable
-        Dim dataCnn As OleDbConnection
+        Dim dataCnn As OleDbConnection = Nothing
         Dim dataCmd As OleDbCommand
         Dim dsApproval As DataTable
         Try
@@ -190,6 +190,7 @@ Public Class Data
         Catch ex As Exception
             Throw ex
         Finally
+            If Not dataCnn Is Nothing Then dataCnn.Close()
         End Try
 
     End Function
@@ -320,9 +321,9 @@ Public Class Data
                     ElseIf FieldName = "Address1and2" Then
                         Return dtMyRecord.Rows(0).Item("ADDRESS_1").ToString & " " & dtMyRecord.Rows(0).Item("ADDRESS_2").ToString
                     ElseIf FieldName = "CityStateandZip" Then
-                        If Not dtMyRecord.Rows(0).Item("ZIP_CODE") Is Nothing Then
+                        If Not dtMyRecord.Columns("ZIP_CODE") Is Nothing AndAlso Not IsDBNull(dtMyRecord.Rows(0).Item("ZIP_CODE")) Then
                             Return dtMyRecord.Rows(0).Item("CITY").ToString & ", " & dtMyRecord.Rows(0).Item("State").ToString & " " & dtMyRecord.Rows(0).Item("ZIP_CODE").ToString
-                        ElseIf Not dtMyRecord.Rows(0).Item("POSTAL_CODE") Is Nothing Then
+                        ElseIf Not dtMyRecord.Columns("POSTAL_CODE") Is Nothing AndAlso Not IsDBNull(dtMyRecord.Rows(0).Item("POSTAL_CODE")) Then
                             Return dtMyRecord.Rows(0).Item("CITY").ToString & ", " & dtMyRecord.Rows(0).Item("State").ToString & " " & dtMyRecord.Rows(0).Item("POSTAL_CODE").ToString
                         End If
                     End If
@@ -467,7 +468,7 @@ Public Class Data
 
                                     dsReport.Tables.Add(rpTable)
                                 Catch ex As Exception
-
+                                    MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End Try
 
                             End If
@@ -560,16 +561,16 @@ Public Class Data
 
                                                 Case TableInfoClass.RelationParentFilters.FilterwRecords
                                                     If dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & tb.TableName & ").EDIT_DATE) > 0"
+                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(tb.AliasName = String.Empty, tb.TableName, tb.AliasName) & ").EDIT_DATE) > 0"
 
                                                     Else
-                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter += " OR COUNT(Child(" & tb.TableName & ").EDIT_DATE) > 0"
+                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter += " OR COUNT(Child(" & IIf(tb.AliasName = String.Empty, tb.TableName, tb.AliasName) & ").EDIT_DATE) > 0"
                                                     End If
                                                 Case TableInfoClass.RelationParentFilters.FilterwoRecords
                                                     If dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & tb.TableName & ").EDIT_DATE) = 0"
+                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(tb.AliasName = String.Empty, tb.TableName, tb.AliasName) & ").EDIT_DATE) = 0"
                                                     Else
-                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter += " OR COUNT(Child(" & tb.TableName & ").EDIT_DATE) = 0"
+                                                        dsReport.Tables(tb.TableNameParent).DefaultView.RowFilter += " OR COUNT(Child(" & IIf(tb.AliasName = String.Empty, tb.TableName, tb.AliasName) & ").EDIT_DATE) = 0"
                                                     End If
 
                                             End Select
@@ -625,7 +626,7 @@ Public Class Data
                     AddFields = True
                     AddFields = AddFieldinSQLSelect(TableName.ToUpper, dr("FUNCTIONCOLUMN").ToString)
                     If dr("ACTDATATYPE").ToString.ToUpper = "KEYID" Then
-                        If dr("DISPLAYNAME").ToString.ToUpper <> dr("FUNCTIONCOLUMN").ToString.ToUpper Or dr("FUNCTIONCOLUMN").ToString.ToUpper.StartsWith(dr("DISPLAYNAME").ToString.ToUpper) Then
+                        If dr("DISPLAYNAME").ToString.ToUpper <> dr("FUNCTIONCOLUMN").ToString.ToUpper AndAlso Not dr("FUNCTIONCOLUMN").ToString.ToUpper.StartsWith(dr("DISPLAYNAME").ToString.ToUpper) Then
                             AddFields = False
                         End If
                     End If

@@ -389,16 +389,16 @@ Public Class Data
                                         Case TableInfoClass.RelationParentFilterEnum.ExcludeOrphans
                                             ' displays only the parent records that have related child records.
                                             If dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & vTable.TableName & ").EDIT_DATE) > 0"
+                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(vTable.AliasName = String.Empty, vTable.TableName, vTable.AliasName) & ").EDIT_DATE) > 0"
                                             Else
-                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & vTable.TableName & ").EDIT_DATE) > 0"
+                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(vTable.AliasName = String.Empty, vTable.TableName, vTable.AliasName) & ").EDIT_DATE) > 0"
                                             End If
                                         Case TableInfoClass.RelationParentFilterEnum.RestrictToOrphans
                                             ' displays only the parent records that DON'T have related child records.
                                             If dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = String.Empty Then
-                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & vTable.TableName & ").EDIT_DATE) = 0"
+                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter = "COUNT(Child(" & IIf(vTable.AliasName = String.Empty, vTable.TableName, vTable.AliasName) & ").EDIT_DATE) = 0"
                                             Else
-                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & vTable.TableName & ").EDIT_DATE) = 0"
+                                                dsData.Tables(vTable.TableNameParent).DefaultView.RowFilter &= " OR COUNT(Child(" & IIf(vTable.AliasName = String.Empty, vTable.TableName, vTable.AliasName) & ").EDIT_DATE) = 0"
                                             End If
                                     End Select
                                 Catch ex As Exception

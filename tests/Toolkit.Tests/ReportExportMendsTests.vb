@@ -1,0 +1,28 @@
+Imports System.IO
+Imports Gallanex.Common.Reporting
+Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
+Imports Xunit
+
+''' <summary>
+''' Reporting's report data on the sample database through ACT!'s OLE DB provider: a report's filter joins a query
+''' that sorts, and a table read without a query keeps the table's own key.
+''' </summary>
+Public Class ReportExportMendsTests
+
+    Private Shared Function LogOn() As Act.Framework.ActFramework
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportExportMendsTests).Assembly.Location), "sample.xml"), File)
+        Dim Framework As New Act.Framework.ActFramework
+        Framework.LogOn(File, "Alex Reed", "")
+        Return Framework
+    End Function
+
+    ''' <summary>A table read with no query of its own (all its fields, as an automatic run of such a report reads it) has its key column.</summary>
+    <Fact>
+    Public Sub TableReadWithoutAQueryKeepsItsKey()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim Result As DataSet = Data.GetDataSet(Framework.CurrentACTOLEDB2, Framework.CurrentDatabase, "", "", "CONTACT", False, False, True)
+        Assert.True(Result.Tables(0).Columns.Contains("CONTACTID"))
+    End Sub
+
+End Class
