@@ -13,7 +13,7 @@ Public Class Email
             Dim sEmailSubject As String = "Error: Impact Report Designer"
             ' The version is read from the file of the assembly that called this method, not this
             ' one. The body uses <br/> because it is assigned to HTMLBody.
-            Dim sEmailBody As String = "Dear Support Team; <br/> I am getting an error when accessing my data via the ACT! OleDB Provider for Reporting 2.0.  The error I am receiving is: <br/><br/> " & oleException.Message & " <br/><br/> On this select statement: <br/><br/> " & SQLString & " <br/><br/> My Impact! version is: <br/> Impact: " & System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetCallingAssembly.Location).FileVersion.ToString & " <br/><br/> Thanks for your quick response."
+            Dim sEmailBody As String = "Dear Support Team; <br/> I am getting an error when accessing my data via the ACT! OleDB Provider for Reporting 2.0.  The error I am receiving is: <br/><br/> " & System.Net.WebUtility.HtmlEncode(oleException.Message) & " <br/><br/> On this select statement: <br/><br/> " & System.Net.WebUtility.HtmlEncode(SQLString) & " <br/><br/> My Impact! version is: <br/> Impact: " & System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetCallingAssembly.Location).FileVersion.ToString & " <br/><br/> Thanks for your quick response."
             Dim bCreateHistory As Boolean = False
             Dim bReturnReceipt As Boolean = False
             Dim bIsPrivate As Boolean = False

@@ -20,13 +20,13 @@ Public Class Email
    " I am getting an error when accessing my data via the ACT! OleDB Provider for Reporting 2.0.  The error I am receiving is:" & _
    " <br/>" & _
    "<br/>" & _
-   " " & oleException.Message & _
+   " " & System.Net.WebUtility.HtmlEncode(oleException.Message) & _
    " <br/>" & _
    "<br/>" & _
    " On this select statement:" & _
    " <br/>" & _
    "<br/>" & _
-   " " & SQLString & _
+   " " & System.Net.WebUtility.HtmlEncode(SQLString) & _
    " <br/>" & _
    "<br/>" & _
    " My Impact! version is:" & _

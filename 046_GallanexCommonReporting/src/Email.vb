@@ -7,7 +7,7 @@ Public Class Email
         Try
             Dim toUser As String = "Support@vendor.example"
             Dim ccList As String = " "
-            Dim sEmailBody As String = "Dear Support Team; <br/> I am getting an error when accessing my data via the ACT! OleDB Provider for Reporting 2.0.  The error I am receiving is: <br/><br/> " & oleException.Message & " <br/><br/> On this select statement: <br/><br/> " & SQLString & " <br/><br/> My Impact! version is: <br/> Impact: " & System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetCallingAssembly.Location).FileVersion.ToString & " <br/><br/> Thanks for your quick response."
+            Dim sEmailBody As String = "Dear Support Team; <br/> I am getting an error when accessing my data via the ACT! OleDB Provider for Reporting 2.0.  The error I am receiving is: <br/><br/> " & System.Net.WebUtility.HtmlEncode(oleException.Message) & " <br/><br/> On this select statement: <br/><br/> " & System.Net.WebUtility.HtmlEncode(SQLString) & " <br/><br/> My Impact! version is: <br/> Impact: " & System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetCallingAssembly.Location).FileVersion.ToString & " <br/><br/> Thanks for your quick response."
             Dim sEmailSubject As String = "Error: Impact Report Designer"
             Dim CreateHistory As Boolean = False
             Dim ReturnReceipt As Boolean = False
