@@ -99,7 +99,7 @@ Public Class ExportOptions
                 If Not (StartupRow("pdfPasswordSecurityOptions_OpenPassword").ToString = String.Empty) Then pdfex.PasswordSecurityOptions.OpenPassword = Utilities.Security.Decrypt(StartupRow("pdfPasswordSecurityOptions_OpenPassword"))
                 If Not (StartupRow("pdfPasswordSecurityOptions_PermissionsPassword").ToString = String.Empty) Then pdfex.PasswordSecurityOptions.PermissionsPassword = Utilities.Security.Decrypt(StartupRow("pdfPasswordSecurityOptions_PermissionsPassword"))
                 'should be set in client
-                pdfex.NeverEmbeddedFonts = "Tahoma;Courier New"
+                If StartupRow("pdfNeverEmbeddedFonts").ToString = String.Empty Then pdfex.NeverEmbeddedFonts = "Tahoma;Courier New"
             End If
         Catch ex As Exception
             Throw ex
