@@ -3,6 +3,7 @@ Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Data
 Imports System.Windows.Forms
+Imports System.Text.RegularExpressions
 Imports DevExpress.XtraReports.UI
 Imports Gallanex.Common.Utilities
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner.ExportOptions
@@ -21,11 +22,11 @@ Public Class XtraReportACT
     End Sub
 
     Private Sub report_BeforePrint() Handles Me.BeforePrint
-        If FilterString IsNot String.Empty Then
-            If QueryString.ToUpper().Contains(" WHERE ") Then
-                Report.DataSource = Data.GetDataSet(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString & " AND " & FilterString, QueryTableName, False, False)
+        If Not String.IsNullOrEmpty(FilterString) Then
+            If Regex.IsMatch(QueryString.Substring(0, OrderByIndex(QueryString)), "\bWHERE\b", RegexOptions.IgnoreCase) Then
+                Report.DataSource = Data.GetDataSet(CurrentConnectionString, CurrentDatabase, ReportDataSet, InsertBeforeOrderBy(QueryString, " AND " & FilterString), QueryTableName, False, False)
             Else
-                Report.DataSource = Data.GetDataSet(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString & " WHERE " & FilterString, QueryTableName, False, False)
+                Report.DataSource = Data.GetDataSet(CurrentConnectionString, CurrentDatabase, ReportDataSet, InsertBeforeOrderBy(QueryString, " WHERE " & FilterString), QueryTableName, False, False)
             End If
         Else
             Report.DataSource = Data.GetDataSet(CurrentConnectionString, CurrentDatabase, ReportDataSet, QueryString, QueryTableName, False, False)
@@ -51,6 +52,17 @@ Public Class XtraReportACT
 
     End Sub
 
+
+    Private Shared Function OrderByIndex(ByVal query As String) As Integer
+        Dim m As Match = Regex.Match(query, "\bORDER\s+BY\b", RegexOptions.IgnoreCase Or RegexOptions.RightToLeft)
+        Return If(m.Success, m.Index, query.Length)
+    End Function
+
+    Private Shared Function InsertBeforeOrderBy(ByVal query As String, ByVal clause As String) As String
+        Dim i As Integer = OrderByIndex(query)
+        If i = query.Length Then Return query & clause
+        Return query.Substring(0, i) & clause & " " & query.Substring(i)
+    End Function
 
     Private Sub pageBreak_BeforePrint(ByVal sender As Object, ByVal eObj As Object)
         Try
