@@ -12,10 +12,14 @@ Namespace NameCreationService
             Me.nc = nc
         End Sub
         Public Function CreateName(ByVal container As System.ComponentModel.IContainer, ByVal dataType As Type) As String Implements System.ComponentModel.Design.Serialization.INameCreationService.CreateName
-            ' Names depend only on this instance's counter; the container and type are ignored.
-            ' The first call returns MyCustomName1, the second MyCustomName2.
-            counter += 1
-            Return "MyCustomName" + counter.ToString()
+            ' Names depend on this instance's counter, skipping names already in the container; the type is ignored.
+            ' With an empty container the first call returns MyCustomName1, the second MyCustomName2.
+            Dim newName As String
+            Do
+                counter += 1
+                newName = "MyCustomName" + counter.ToString()
+            Loop While container IsNot Nothing AndAlso container.Components(newName) IsNot Nothing
+            Return newName
         End Function
 
         ''' <summary>

@@ -15,6 +15,9 @@ Namespace NameCreationService
 
         Public Function CreateName(ByVal container As IContainer, ByVal dataType As Type) As String Implements System.ComponentModel.Design.Serialization.INameCreationService.CreateName
             counter = counter + 1
+            Do While container IsNot Nothing AndAlso container.Components("MyCustomName" & counter.ToString) IsNot Nothing
+                counter = counter + 1
+            Loop
             Return "MyCustomName" & counter.ToString
         End Function
 
