@@ -306,7 +306,7 @@ Public Class Preferences_StandAlone
             If MyDataRow Is Nothing Then
                 'Add Row
                 MyDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                MyDataRow.Item("PreferenceName") = AttributeName
+                MyDataRow.Item("PreferenceName") = AttributeName.Trim
                 MyDataRow.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(MyDataRow)
             Else

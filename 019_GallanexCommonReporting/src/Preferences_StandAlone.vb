@@ -341,7 +341,7 @@ Public Class Preferences_StandAlone
 
             If Row Is Nothing Then
                 Dim newRow As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow
-                newRow.Item("PreferenceName") = AttributeName
+                newRow.Item("PreferenceName") = AttributeName.Trim
                 newRow.Item("PreferenceValue") = Value
                 Me.oDataSetConfig.Tables(0).Rows.Add(newRow)
             Else

@@ -264,12 +264,12 @@ Public Class Preferences_View
             Dim oRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If oRow Is Nothing Then
                 Dim oNewRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewRow("PreferenceName") = AttributeName
+                oNewRow("PreferenceName") = AttributeName.Trim
                 oNewRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oNewRow)
                 bModified = True
             Else
-                If Not oRow("PreferenceValue") = Value Then
+                If oRow("PreferenceValue") Is DBNull.Value OrElse Not oRow("PreferenceValue") = Value Then
                     oRow("PreferenceValue") = Value
                     bModified = True
                 End If

@@ -276,7 +276,7 @@ Public Class Preferences_StandAlone
             If oRow Is Nothing Then
                 Dim oRowNew As DataRow
                 oRowNew = Me.oDataSetConfig.Tables(ConfigTableName).NewRow()
-                oRowNew.Item("PreferenceName") = AttributeName
+                oRowNew.Item("PreferenceName") = AttributeName.Trim
                 oRowNew.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oRowNew)
             Else
