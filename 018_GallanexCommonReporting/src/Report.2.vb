@@ -31,6 +31,8 @@ Partial Public Class Report
             Dim imageExportOptions As ImageExportOptions = ExportOptions.ImageExportOptions(AutoRunRow)
 
             '//REM :: CREATE REPORT :: REM\\
+            ' A report made here is disposed at the end; one passed in stays the caller's.
+            Dim OwnReport As Boolean = PreviewReport Is Nothing
             If PreviewReport Is Nothing Then
 
                 Try
@@ -318,6 +320,7 @@ Partial Public Class Report
                             Dim PrintToolBase As ReportPrintTool = New ReportPrintTool(PreviewReport, False)
                             PrintToolBase.Report.CreateDocument(False)
                             PrintToolBase.Print(AutoRunRow("actionprintername").ToString)
+                            PrintToolBase.Dispose()
                         Else
                             EmailError(Logger, New Exception("Printer not ready :" + PrinterChecksPassed.ToString), "The printer returned the status of " + PrinterChecksPassed.ToString + " so the print job was cancelled.", AutoRunRow("ReportXfile"))
                         End If
@@ -340,6 +343,8 @@ Partial Public Class Report
                                 Catch ex2 As Exception
                                     MessageBox.Show(ex.Message & vbCr & vbCr & ex2.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End Try
+                                If PrintReport IsNot Nothing Then PrintReport.Dispose()
+                                If OwnReport Then PreviewReport.Dispose()
                                 Return False
                             End Try
                         End If
@@ -665,6 +670,8 @@ Partial Public Class Report
             End If
 
             ' True is also returned after emailed failures, such as a printer that was not ready.
+            If PrintReport IsNot Nothing Then PrintReport.Dispose()
+            If OwnReport Then PreviewReport.Dispose()
             Return True
         Catch ex As Exception
             Logger.Write(" AutoRun : EmailError 014= " & ex.Message & vbCr)

@@ -38,12 +38,11 @@ Partial Public Class Report
                     posLeft += ColumnWidth
                 Next Column
             End If
-            ' Sorting applies to the whole detail band, not just the child columns added
-            ' above.
+            ' Sorting applies to this child's own detail band, so the child rows are sorted.
             If Not ColumnsSorted Is String.Empty Then
-                ' This needs the report to already contain a detail band. Any failure here is
+                ' This needs Band to be the child's DetailReportBand. Any failure here is
                 ' caught by the Catch below.
-                Dim xtraDetail As DetailBand = Report.Bands(BandKind.Detail)
+                Dim xtraDetail As DetailBand = CType(Band, DetailReportBand).Bands(BandKind.Detail)
                 ' List order is sort priority. Names are not trimmed, so "A, B" sorts on "A"
                 ' and " B" with the leading space.
                 For Each ColumnSorted As String In ColumnsSorted.Split(CType(",", Char))
@@ -117,7 +116,7 @@ Partial Public Class Report
                 Next Column
             End If
             If Not ColumnsSorted Is String.Empty Then
-                Dim xtraDetail As DetailBand = Report.Bands(BandKind.Detail)
+                Dim xtraDetail As DetailBand = CType(Band, DetailReportBand).Bands(BandKind.Detail)
                 For Each ColumnSorted As String In ColumnsSorted.Split(CType(",", Char))
                     xtraDetail.SortFields.Add(New GroupField(ColumnSorted, XRColumnSortOrder.Ascending))
                 Next

@@ -437,6 +437,7 @@ Partial Public Class Report
             End If
             Mailserver.EnableSsl = EnableSsl
             Mailserver.Send(Letter)
+            Letter.Dispose()
             Logger.Write(" SendReportEmailviaSMTP : sent " & ReportFileName)
             Return True
 

@@ -147,6 +147,8 @@ Public Class Report
                 Else
                     EmailError(ex, "AutoRunReport:CreateDocument", AutoRunRow("ReportXfile"))
                 End If
+                rpztx.Dispose()
+                prtz.Dispose()
                 Return False
             End Try
 
@@ -201,6 +203,7 @@ Public Class Report
                         ' receives every page.
                         lPrinterTool.Report.CreateDocument(False)
                         lPrinterTool.Print(AutoRunRow("actionprintername").ToString)
+                        lPrinterTool.Dispose()
                     Else
                         EmailError(New Exception("Printer not ready :" & lPrinterStatus.ToString), "The printer returned the status of " & lPrinterStatus.ToString & " so the print job was cancelled.", AutoRunRow("ReportXfile"))
                     End If
@@ -268,11 +271,11 @@ Public Class Report
                                     Else
                                         DV = New DataView(DirectCast(prtz.DataSource, DataSet).Tables(0), "ImpactReportPageBreakNumber>0", "ImpactReportPageBreakNumber", DataViewRowState.CurrentRows)
                                     End If
-                                    ' The first table row supplies the field values for the e-mail
-                                    ' merge. An empty table leaves localdatrow as Nothing, and the
+                                    ' The view's first row supplies the field values for the e-mail
+                                    ' merge. An empty view leaves localdatrow as Nothing, and the
                                     ' merge is skipped.
-                                    If DV.Table.Rows.Count > 0 Then
-                                        localdatrow = DV.Table.Rows(0)
+                                    If DV.Count > 0 Then
+                                        localdatrow = DV(0).Row
                                     End If
 
                                 Case 1
@@ -282,6 +285,7 @@ Public Class Report
                                     If DirectCast(prtz.DataSource, DataSet).Tables(0).Columns.Contains("ImpactReportPageBreakNumber") = False Then
                                         EmailError(New Exception("No page break was found on the report. One page break need to be added to the report to split into seperate documents."), "The print job was cancelled.", AutoRunRow("ReportXfile"))
                                     Else
+                                        rpztx.PrintingSystem.ExportToPdf(AutoRunRow("actionoutputfilename"), o)
                                         Dim mostRecentBreak As Integer = 1
                                         Dim pageBreakNumber As Integer = 1
                                         Dim DV As New DataView(DirectCast(prtz.DataSource, DataSet).Tables(0), "ImpactReportPageBreakNumber>0", "ImpactReportPageBreakNumber", DataViewRowState.CurrentRows)
@@ -328,6 +332,7 @@ Public Class Report
                                     ' put pages 1-3 in Smith.rtf and pages 4-5 in Jones.rtf. A
                                     ' missing file makes ReadAllText throw, and AutoRun reports it
                                     ' and returns False.
+                                    rpztx.PrintingSystem.ExportToRtf(AutoRunRow("actionoutputfilename"), u)
                                     Dim pstring As String = Path.GetTempPath() & "\" & prtz.DisplayName & ".txt"
 
                                     'Get the text by page
@@ -396,6 +401,8 @@ Public Class Report
             End Select
 
 
+            rpztx.Dispose()
+            prtz.Dispose()
             Return True
         Catch ex As Exception
             EmailError(ex, "AutoRunReport", AutoRunRow("ReportXfile"))
@@ -831,6 +838,7 @@ Public Class Report
                 Mailserver.Port = Convert.ToInt32(SMTPPort)
             End If
             Mailserver.Send(Letter)
+            Letter.Dispose()
             Return True
 
         Catch smtpEx As SmtpException
@@ -1702,8 +1710,8 @@ Public Class Report
             End If
 
             If Not ColumnsSorted Is String.Empty Then
-                ' Sort fields and group headers go to the report's top-level bands, not into Band.
-                Dim mydetail As DevExpress.XtraReports.UI.DetailBand = DirectCast(Report.Bands(BandKind.Detail), DevExpress.XtraReports.UI.DetailBand)
+                ' Sort fields go to Band's own detail band; group headers go to the report's top-level bands.
+                Dim mydetail As DevExpress.XtraReports.UI.DetailBand = DirectCast(CType(Band, DevExpress.XtraReports.UI.DetailReportBand).Bands(0), DevExpress.XtraReports.UI.DetailBand)
 
 
                 For Each s As String In ColumnsSorted.Split(",")

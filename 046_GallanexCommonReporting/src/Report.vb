@@ -362,7 +362,7 @@ Public Class Report
             End If
 
             If ColumnsSorted IsNot String.Empty Then   'Columns Sorted
-                Dim myBand As DevExpress.XtraReports.UI.DetailBand = Report.Bands(BandKind.Detail)  'Parent Band
+                Dim myBand As DevExpress.XtraReports.UI.DetailBand = DirectCast(CType(Band, DetailReportBand).Bands(0), DetailBand)  'Child Band
                 Dim Column As String
                 For Each Column In ColumnsSorted.Split(CChar(","))
                     myBand.SortFields.Add(New GroupField(Column, XRColumnSortOrder.Ascending))

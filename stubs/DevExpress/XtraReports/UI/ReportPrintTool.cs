@@ -2,7 +2,7 @@
 // tool of a report.
 namespace DevExpress.XtraReports.UI
 {
-    public class ReportPrintTool
+    public class ReportPrintTool : System.IDisposable
     {
         public ReportPrintTool(XtraReport report) : this(report, true) { }
         public ReportPrintTool(XtraReport report, bool createDocument)
@@ -55,5 +55,8 @@ namespace DevExpress.XtraReports.UI
                 return true;
             }
         }
+
+        /// <summary>Releases the tool (the stand-in holds nothing).</summary>
+        public void Dispose() { }
     }
 }
