@@ -57,6 +57,7 @@ Public Class frmExport
                 ' plain concatenation below.
                 Dim TempExportDirectory As String = IO.Path.GetTempPath & Computer.JustFileNameNoExt(IO.Path.GetRandomFileName) & "\"
                 IO.Directory.CreateDirectory(TempExportDirectory)
+                Try
 
                 For i = 0 To GridExReports.RowCount - 1
                     Dim objRow As Janus.Windows.GridEX.GridEXRow = Nothing
@@ -74,7 +75,7 @@ Public Class frmExport
                     End If
                 Next
 
-                Zip.ZipUtil.ZipFiles(TempExportDirectory, objSaveDialog.FileName, txtPassword1.Text.Trim)
+                Zip.ZipUtil.ZipFiles(TempExportDirectory, objSaveDialog.FileName, If(chkPassWordProtectFile.CheckState = CheckState.Checked, txtPassword1.Text.Trim, ""))
 
                 ' Success is judged only by whether the output file exists.
                 If IO.File.Exists(objSaveDialog.FileName) = True Then
@@ -85,8 +86,10 @@ Public Class frmExport
                     MessageBox.Show("Error creating file: " & objSaveDialog.FileName, "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
 
-                ' Runs whether or not the zip was created.
-                IO.Directory.Delete(TempExportDirectory, True)
+                Finally
+                    ' Runs whether or not the zip was created.
+                    IO.Directory.Delete(TempExportDirectory, True)
+                End Try
 
             End If
 

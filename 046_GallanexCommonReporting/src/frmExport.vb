@@ -63,6 +63,7 @@ Public Class frmExport
                 ' only the reports copied here.
                 Dim sTempPath As String = Path.GetTempPath() & Utilities.Computer.JustFileNameNoExt(Path.GetRandomFileName()) & "\"
                 Directory.CreateDirectory(sTempPath)
+                Try
                 Dim lRow As Integer
                 For lRow = 0 To GridExReports.RowCount - 1
                     Dim oRow As GridEXRow = Nothing
@@ -74,7 +75,7 @@ Public Class frmExport
                         File.Copy(oRow.DataRow.row("Location"), sTempPath & Utilities.Computer.JustFileName(oRow.DataRow.row("Location")), True)
                     End If
                 Next
-                Utilities.Zip.ZipUtil.ZipFiles(sTempPath, oSfd.FileName, txtPassword1.Text.Trim())
+                Utilities.Zip.ZipUtil.ZipFiles(sTempPath, oSfd.FileName, If(chkPassWordProtectFile.CheckState = CheckState.Checked, txtPassword1.Text.Trim(), ""))
                 ' Success is judged only by the zip existing at the chosen path.
                 If File.Exists(oSfd.FileName) Then
                     MessageBox.Show("Export complete.                                    ", "Impact Report Designer", _
@@ -85,8 +86,10 @@ Public Class frmExport
                     MessageBox.Show("Error creating file: " & oSfd.FileName, "Impact Report Designer", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
-                ' The temp folder is removed whether or not the zip was created.
-                Directory.Delete(sTempPath, True)
+                Finally
+                    ' The temp folder is removed whether or not the zip was created.
+                    Directory.Delete(sTempPath, True)
+                End Try
             End If
 
         Catch ex As Exception
