@@ -72,10 +72,11 @@ Public Class frmImport
                 End If
             Next
             MessageBox.Show("Download complete.                         ", "Download", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             LogError.Write(ex, "Download:btnOK_Click")
+            Me.DialogResult = Windows.Forms.DialogResult.Abort
         End Try
-        Me.DialogResult = Windows.Forms.DialogResult.OK
         CleanUptempFolder()
         Me.Close()
     End Sub
