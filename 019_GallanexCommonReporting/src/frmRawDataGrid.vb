@@ -86,12 +86,12 @@ Public Class frmRawDataGrid
                 GridEXExporter1.IncludeHeaders = True
 
                 ' FileMode.Create overwrites a file the user chose to replace.
-                Dim outputStream As New FileStream(SFD.FileName, _
+                Using outputStream As New FileStream(SFD.FileName, _
                                                    FileMode.Create, _
                                                    FileAccess.ReadWrite, FileShare.ReadWrite)
 
                 GridEXExporter1.Export(outputStream)
-                outputStream.Close()
+                End Using
 
 
                 If File.Exists(SFD.FileName) Then

@@ -85,10 +85,10 @@ Public Class frmRawDataGrid
                 exporter.IncludeHeaders = True
 
                 ' FileMode.Create overwrites an existing file of the same name.
-                Dim stream As New FileStream(saveFileDialog1.FileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
+                Using stream As New FileStream(saveFileDialog1.FileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
                 ' Export the GridEX to a stream.
                 exporter.Export(stream)
-                stream.Close()
+                End Using
 
                 If File.Exists(saveFileDialog1.FileName) Then
                     If MessageBox.Show("Open the file now?                         ", "Impact Report Designer", _
