@@ -162,13 +162,13 @@ Partial Public Class frmReportDesigner
                                 + "[" + tableInfo.TableName + "]"
 
                 If tableInfo.TableNameParent <> String.Empty Then
-                    ' A table with a parent is linked on its own "<TableName>ID" column equal to
-                    ' the parent's relation column. For table HISTORY with parent CONTACT and
-                    ' relation column CONTACTID this adds [HISTORY].[HISTORYID] =
-                    ' [CONTACT].[CONTACTID]. Tables without a parent add no condition, and if none
-                    ' has one, no WHERE is written.
+                    ' A table with a parent is linked on its relation column equal to the
+                    ' parent's relation column. For table HISTORY with parent CONTACT and relation
+                    ' columns CONTACTID this adds [HISTORY].[CONTACTID] = [CONTACT].[CONTACTID].
+                    ' Tables without a parent add no condition, and if none has one, no WHERE is
+                    ' written.
                     WhereString = IIf(WhereString = String.Empty, WhereString, WhereString + " AND ") _
-                                    + " [" + tableInfo.TableName + "].[" + tableInfo.TableName + "ID] = " _
+                                    + " [" + tableInfo.TableName + "].[" + tableInfo.RelationColumn + "] = " _
                                     + "[" + tableInfo.TableNameParent + "].[" + tableInfo.RelationColumnParent + "] "
                 End If
 
@@ -185,7 +185,7 @@ Partial Public Class frmReportDesigner
 
             ' Example result for tables CONTACT (columns A,B) and HISTORY (column C, parent
             ' CONTACT): SELECT [CONTACT].[A], [CONTACT].[B], [HISTORY].[C] FROM [CONTACT],
-            ' [HISTORY] WHERE  [HISTORY].[HISTORYID] = [CONTACT].[CONTACTID].
+            ' [HISTORY] WHERE  [HISTORY].[CONTACTID] = [CONTACT].[CONTACTID].
             SelectFromDataSet = "SELECT " + ColumnString + " FROM " + TableString _
                                 + IIf(WhereString <> String.Empty, " WHERE " + WhereString, "")
 
