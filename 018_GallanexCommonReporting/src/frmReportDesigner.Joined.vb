@@ -230,8 +230,7 @@ Partial Public Class frmReportDesigner
                             ' A field already in the list, either first or after a comma, is not
                             ' added again. For example, adding [CITY] to "ID,NAME" gives
                             ' "ID,NAME,CITY", while adding [Name] leaves it unchanged.
-                            If Not sensetiveTableInfo.Columns.ToUpper.Contains("," & strField) _
-                            And Not sensetiveTableInfo.Columns.ToUpper.StartsWith(strField) Then
+                            If Not ("," & sensetiveTableInfo.Columns.ToUpper & ",").Contains("," & strField & ",") Then
                                 ' An empty list takes the field with no leading comma, so the
                                 ' stored list never starts with a separator.
                                 If sensetiveTableInfo.Columns = String.Empty Then

@@ -95,10 +95,13 @@ Partial Public Class frmReportDesigner
                 exporter.IncludeHeaders = True
                 ' FileMode.Create overwrites an existing file at the chosen path.
                 Dim stream As FileStream = New System.IO.FileStream(SaveFileDialog1.FileName, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
-                exporter.Export(stream)
-                ' The stream is closed before Process.Start so the opening application can read
-                ' the finished file.
-                stream.Close()
+                Try
+                    exporter.Export(stream)
+                Finally
+                    ' The stream is closed before Process.Start so the opening application can read
+                    ' the finished file.
+                    stream.Close()
+                End Try
                 If System.IO.File.Exists(SaveFileDialog1.FileName) Then
                     If MessageBox.Show("Open the file now?                         ", "Impact Report Designer", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                         System.Diagnostics.Process.Start(SaveFileDialog1.FileName)
@@ -462,8 +465,7 @@ Partial Public Class frmReportDesigner
                             ' A field already in the list, either first or after a comma, is not
                             ' added again. For example, adding [CITY] to "ID,NAME" gives
                             ' "ID,NAME,CITY", while adding [Name] leaves it unchanged.
-                            If Not sensetiveTableInfo.Columns.ToUpper.Contains("," & strField) _
-                            And Not sensetiveTableInfo.Columns.ToUpper.StartsWith(strField) Then
+                            If Not ("," & sensetiveTableInfo.Columns.ToUpper & ",").Contains("," & strField & ",") Then
                                 ' An empty list takes the field with no leading comma, so the
                                 ' stored list never starts with a separator.
                                 If sensetiveTableInfo.Columns = String.Empty Then

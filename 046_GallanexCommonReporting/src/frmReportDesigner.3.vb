@@ -115,8 +115,11 @@ Partial Public Class frmReportDesigner
 
                 ' FileMode.Create overwrites an existing file of the same name.
                 Dim fs As New System.IO.FileStream(sfd.FileName, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
-                exporter.Export(fs)
-                fs.Close()
+                Try
+                    exporter.Export(fs)
+                Finally
+                    fs.Close()
+                End Try
 
                 If IO.File.Exists(sfd.FileName) Then
                     If MessageBox.Show("Open the file now?                         ", "Impact Report Designer", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
