@@ -287,7 +287,7 @@ Partial Public Class frmReportDesigner
             End If
 
             'if the report is empty exit
-            If Report.ReportDataSet Is String.Empty Then
+            If Report.ReportDataSet = String.Empty Then
                 Exit Sub
             End If
 
@@ -298,6 +298,7 @@ Partial Public Class frmReportDesigner
             tbls = Report.ReportDataSet.Split(TableInfoClass.delimiterTable)
             Dim tblInfo As TableInfoClass = Nothing
             Dim clnName As String
+            Dim matchIdx As Integer = -1
 
             ' find the table in the data set and update the selected columns info on the row.
             For i As Integer = 0 To tbls.Length - 1
@@ -314,17 +315,19 @@ Partial Public Class frmReportDesigner
                             ' removing B leaves "A,C". A single column "A" becomes an empty
                             ' string.
                             If tblInfo.Columns.IndexOf(",") = -1 Then
-                                tblInfo.Columns = tblInfo.Columns.Replace(clnName, "")
+                                If tblInfo.Columns.ToUpper = clnName Then tblInfo.Columns = ""
                             Else
-                                If tblInfo.Columns.ToString.StartsWith(clnName + ",") Then
-                                    tblInfo.Columns = tblInfo.Columns.Replace(clnName + ",", "")
+                                If tblInfo.Columns.ToString.ToUpper.StartsWith(clnName + ",") Then
+                                    tblInfo.Columns = tblInfo.Columns.Substring(clnName.Length + 1)
                                 Else
-                                    tblInfo.Columns = tblInfo.Columns.Replace("," + clnName, "")
+                                    Dim idx As Integer = (tblInfo.Columns.ToUpper + ",").IndexOf("," + clnName + ",")
+                                    If idx >= 0 Then tblInfo.Columns = tblInfo.Columns.Remove(idx, clnName.Length + 1)
                                 End If
                             End If
                         End If
                         ' Only the first matching entry is updated, and tblInfo keeps that entry
                         ' for the rebuild below.
+                        matchIdx = i
                         Exit For
                     End If
                 End If
@@ -336,7 +339,7 @@ Partial Public Class frmReportDesigner
             Dim s1 As String = String.Empty
             For i As Integer = 0 To tbls.Length - 1
                 ' for each table in the data set dt.Rows
-                If New TableInfoClass(tbls(i)).TableName.ToUpper = datasource.DataSourceName.ToUpper Then
+                If i = matchIdx Then
                     s1 += IIf(s1 = String.Empty, "", TableInfoClass.delimiterTable) + tblInfo.getTableInfoString
                 Else
                     s1 += IIf(s1 = String.Empty, "", TableInfoClass.delimiterTable) + tbls(i)
@@ -397,17 +400,21 @@ Partial Public Class frmReportDesigner
                     Dim tbls As String()
                     tbls = Report.ReportDataSet.Split(TableInfoClass.delimiterTable)
                     Dim tbi As TableInfoClass = Nothing
+                    Dim delIdx As Integer = -1
 
                     For i As Integer = 0 To tbls.Length - 1
                         tbi = New TableInfoClass(tbls(i))
                         If tbi.TableName.ToUpper = datasource.DataSourceName.ToUpper Then
+                            delIdx = i
                             Exit For
                         End If
                     Next
 
                     ' An empty TableNameParent marks the top-level table. Deleting it is always
                     ' refused, and both the data set and the layout are left untouched.
-                    If tbi.TableNameParent = String.Empty Then
+                    If delIdx = -1 Then
+                        ' the table has no entry in the data set, so there is nothing to remove.
+                    ElseIf tbi.TableNameParent = String.Empty Then
 
                         ' can't remove the top table. 
                         MessageBox.Show("You can not remove the TOP level table. If you need to change this please create another report.", "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
@@ -477,7 +484,7 @@ Partial Public Class frmReportDesigner
                             ' copied verbatim.
                             For i As Integer = 0 To tbls.Length - 1
                                 tbi = New TableInfoClass(tbls(i))
-                                If tbi.TableName.ToUpper <> datasource.DataSourceName.ToUpper Then
+                                If i <> delIdx Then
                                     s1 += IIf(s1 = String.Empty, "", TableInfoClass.delimiterTable) + tbi.getTableInfoString
                                 End If
                             Next
@@ -514,6 +521,7 @@ Partial Public Class frmReportDesigner
     ''' OR we may be creating a totally new report.
     ''' </remarks>
     Private Sub queryBuilder1_DiagramObjectAdding(ByVal fromObject As SQLFromSource, ByVal pos As System.Drawing.Point, ByRef abort As Boolean)
+        Dim handlerDetached As Boolean = False
         Try
 
             ' set a default value of false for abort to allow adding only if this is the first table dropped.
@@ -535,7 +543,7 @@ Partial Public Class frmReportDesigner
                 ' bridge table
                 If QueryBuilder1.QueryStatistics.UsedDatabaseObjects.Count = 1 Then
                     Dim hostTable As String = fromObject.MetadataObject.NameStr
-                    Dim altTable As String = QueryBuilder1.QueryStatistics.UsedDatabaseObjects(0).FullName.QualifiedName
+                    Dim altTable As String = QueryBuilder1.QueryStatistics.UsedDatabaseObjects(0).MetadataObject.NameStr
                     ' The bridge name is the existing table, an underscore, then the dropped
                     ' table. For example, existing A and dropped B give "A_B".
                     Dim bridgeTable As String = altTable + "_" + hostTable
@@ -584,6 +592,7 @@ Partial Public Class frmReportDesigner
                     ' any DiagramObjectAdding raised during that work does not re-enter this
                     ' handler. It is attached again at the end of this branch.
                     RemoveHandler QueryBuilder1.DiagramObjectAdding, AddressOf queryBuilder1_DiagramObjectAdding
+                    handlerDetached = True
 
                     'The second and subsequent table test.
                     Dim currentTables() As String
@@ -607,7 +616,7 @@ Partial Public Class frmReportDesigner
                         ' we need to decide how we will do this eventually ie does JOIN7 have access
                         ' to multiple datasets on the list of reports or do you create a new report for
                         ' each dataset.
-                        Dim aForm As New frmAttachToParent
+                        Using aForm As New frmAttachToParent
                         For i As Integer = 0 To currentTables.Length - 1
                             tbNfo = New TableInfoClass(currentTables(i))
                             aForm.ListBox1.Items.Add(tbNfo.TableName)
@@ -617,6 +626,7 @@ Partial Public Class frmReportDesigner
                         Else
                             parentTable = String.Empty
                         End If
+                        End Using
 
                     End If
                     ' The name is made unique against the existing entries. A table added more
@@ -801,6 +811,7 @@ Partial Public Class frmReportDesigner
             ' Errors are logged and swallowed, and abort keeps whatever value it held when the
             ' failure happened.
             Utilities.LogError.Write(ex, "queryBuilder1_DiagramObjectAdding")
+            If handlerDetached Then AddHandler QueryBuilder1.DiagramObjectAdding, AddressOf queryBuilder1_DiagramObjectAdding
         End Try
 
     End Sub

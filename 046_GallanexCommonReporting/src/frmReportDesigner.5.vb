@@ -31,16 +31,20 @@ Partial Public Class frmReportDesigner
                 Dim TableInfoArray As String() = Me.Report.ReportDataSet.Split(TableInfoClass.delimiterTable)
 
                 tableAttributes = Nothing
+                Dim delIdx As Integer = -1
                 For x As Integer = 0 To TableInfoArray.Length - 1
                     tableAttributes = New TableInfoClass(TableInfoArray(x))
 
                     If tableAttributes.TableName.ToUpper = datasource.DataSourceName.ToUpper Then
+                        delIdx = x
                         Exit For
                     End If
                 Next
                 ' The top table is the only record with no TableNameParent. Aborting keeps it in
                 ' the query.
-                If tableAttributes.TableNameParent = String.Empty Then
+                If delIdx = -1 Then
+                    ' The table has no record in the data set, so there is nothing to remove.
+                ElseIf tableAttributes.TableNameParent = String.Empty Then
                     MessageBox.Show("You can not remove the TOP level table. If you need to change this please create another report.", "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error _
                                  , MessageBoxDefaultButton.Button1)
                     abort = True
@@ -104,13 +108,12 @@ Partial Public Class frmReportDesigner
 
 
                     If Not abort Then
-                        ' Rebuild ReportDataSet without the deleted table. Every record whose
-                        ' TableName matches, ignoring case, is dropped, including ones added under
-                        ' a numbered name, because those keep the base TableName.
+                        ' Rebuild ReportDataSet without the deleted table's record; other
+                        ' records of the same TableName, added under a numbered name, stay.
                         Dim newReportDataSet As String = String.Empty
                         For x As Integer = 0 To TableInfoArray.Length - 1
                             tableAttributes = New TableInfoClass(TableInfoArray(x))
-                            If tableAttributes.TableName.ToUpper <> datasource.DataSourceName.ToUpper Then
+                            If x <> delIdx Then
                                 ' The delimiter goes only between records, never before the first.
                                 newReportDataSet = newReportDataSet + IIf(newReportDataSet = String.Empty, "", TableInfoClass.delimiterTable) + tableAttributes.getTableInfoString
                             End If
