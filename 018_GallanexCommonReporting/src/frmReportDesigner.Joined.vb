@@ -869,7 +869,6 @@ Partial Public Class frmReportDesigner
                         If MessageBox.Show("Add relationship " & strLinkingTables & "?", "Relations", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                             abort = True
                         End If
-                        abort = True
 
                     Case "ParentEntityName"
                         abort = True

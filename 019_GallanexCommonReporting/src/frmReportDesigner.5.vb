@@ -132,7 +132,6 @@ Partial Public Class frmReportDesigner
 						If MessageBox.Show("Add relationship " & strLinkingTables & "?", "Relations", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
 							abort = True
 						End If
-						abort = True
 
 					Case "ParentEntityName"
 						abort = True
@@ -293,9 +292,12 @@ Partial Public Class frmReportDesigner
 			Dim TableInfoArray As String() = Me.Report.ReportDataSet.Split(TableInfoClass.delimiterTable)
 			Dim CurrentTable As TableInfoClass = Nothing
 			For k As Integer = 0 To TableInfoArray.Length - 1
-				CurrentTable = New TableInfoClass(TableInfoArray(k))
+				Dim t As New TableInfoClass(TableInfoArray(k))
 
-				If CurrentTable.TableName.ToUpper = owner.DataSourceName.ToUpper Then Exit For
+				If IIf(t.AliasName = String.Empty, t.TableName, t.AliasName).ToUpper = owner.DataSourceName.ToUpper Then
+					CurrentTable = t
+					Exit For
+				End If
 			Next
 
 			If Not CurrentTable Is Nothing Then
@@ -342,7 +344,7 @@ Partial Public Class frmReportDesigner
 
 				If CurrentTable.TableName.ToUpper = datasource.DataSourceName.ToUpper Then
 					' Check if the column is in the list
-					If Not CurrentTable.Columns.ToUpper.Contains(field.NameStr.ToUpper) Then
+					If Array.IndexOf(CurrentTable.Columns.ToUpper.Split(","c), field.NameStr.ToUpper) < 0 Then
 						If CurrentTable.Columns = String.Empty Then
 							CurrentTable.Columns = field.NameStr.ToUpper
 						Else

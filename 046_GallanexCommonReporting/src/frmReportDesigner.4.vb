@@ -119,8 +119,6 @@ Partial Public Class frmReportDesigner
                         abort = True
                     End If
 
-                    abort = True
-
                 Case "ParentEntityName"
                     abort = True
 
@@ -235,10 +233,13 @@ Partial Public Class frmReportDesigner
             Dim objTableInfoClass As TableInfoClass = Nothing
 
             For i = 0 To SplitReportDataset.Length - 1
-                objTableInfoClass = New TableInfoClass(SplitReportDataset(i))
+                Dim t As New TableInfoClass(SplitReportDataset(i))
 
-                ' The lookup ignores case and compares against TableName only.
-                If objTableInfoClass.TableName.ToUpper = DSO.DataSourceName.ToUpper Then Exit For
+                ' The lookup ignores case and compares against the alias, else the TableName.
+                If IIf(t.AliasName = String.Empty, t.TableName, t.AliasName).ToUpper = DSO.DataSourceName.ToUpper Then
+                    objTableInfoClass = t
+                    Exit For
+                End If
             Next
 
             If Not objTableInfoClass Is Nothing Then
