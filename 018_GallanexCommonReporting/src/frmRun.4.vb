@@ -513,6 +513,7 @@ Partial Public Class frmRun
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "PrintReport")
+            System.Windows.Forms.MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub OnDocumentCreated(ByVal Sender As Object, ByVal e As CreateAreaEventArgs)

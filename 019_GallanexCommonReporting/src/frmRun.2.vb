@@ -124,7 +124,7 @@ Partial Public Class frmRun
                     ' watermark are what appear on screen.
                     Me.PrintControl1.PrintingSystem = RepX.PrintingSystem
 
-                    Report.PrintingSystem.SetCommandVisibility(PrintingSystemCommand.DocumentMap, DevExpress.XtraPrinting.CommandVisibility.All)
+                    RepX.PrintingSystem.SetCommandVisibility(PrintingSystemCommand.DocumentMap, DevExpress.XtraPrinting.CommandVisibility.All)
                     RepX.CreateDocument()
                     uiPanelFilterContainer.Visible = False
                     uiPanelScriptParameters.Visible = False
@@ -155,11 +155,12 @@ Partial Public Class frmRun
                 ' query, filters and script parameters.
                 RepX.SaveLayout(Me.RepxFileName)
             End If
-            ' Skipped when an exception is thrown earlier, because the Catch below only logs the
-            ' error.
+            ' Skipped when an exception is thrown earlier; the Catch below re-enables it.
             Me.mnu_Print.Enabled = True
         Catch ex As Exception
             LogError.Write(ex, "PrintReport")
+            Me.mnu_Print.Enabled = True
+            MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
 
@@ -212,9 +213,10 @@ Partial Public Class frmRun
             ' Create bookmark nodes on the basis of the sorted list. 
             For Each pair As DevExpress.XtraPrinting.BrickPagePair In list
 
-                ' Every brick is cast to TextBrick. Any other brick type throws, and the Catch
-                ' keeps only the bookmarks added so far.
-                Dim bTitle As String = CType(pair.Brick, DevExpress.XtraPrinting.TextBrick).Text
+                ' Only text bricks get bookmarks; other brick types are skipped.
+                Dim textBrick As DevExpress.XtraPrinting.TextBrick = TryCast(pair.Brick, DevExpress.XtraPrinting.TextBrick)
+                If textBrick Is Nothing Then Continue For
+                Dim bTitle As String = textBrick.Text
 
                 Dim node As New DevExpress.XtraPrinting.BookmarkNode(bTitle, pair.Brick, pair.Page)
                 document.BookmarkNodes.Add(node)

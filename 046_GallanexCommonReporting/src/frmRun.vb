@@ -255,8 +255,8 @@ Partial Public Class frmRun
             mSecondReport = New Gallanex.ReportDesigner.XtraReportACT
             mSecondReport.LoadLayout(Me.RepxFileName)
 
-            Me.Report.ReportPath = Me.RepxFileName
-            Me.Report.CurrentDatabase = Me.CurrentDatabase
+            mSecondReport.ReportPath = Me.RepxFileName
+            mSecondReport.CurrentDatabase = Me.CurrentDatabase
 
             mSecondReport.CurrentConnectionString = Me.CurrentConnectionString
             ' Filters are refreshed from the filter control before QueryString is copied, so the
@@ -325,7 +325,7 @@ Partial Public Class frmRun
                     ' The control is pointed at the copy's printing system before CreateDocument,
                     ' so the preview shows that document.
                     Me.PrintControl1.PrintingSystem = mSecondReport.PrintingSystem
-                    Me.Report.PrintingSystem.SetCommandVisibility(CType(1, DevExpress.XtraPrinting.PrintingSystemCommand), DevExpress.XtraPrinting.CommandVisibility.All)
+                    mSecondReport.PrintingSystem.SetCommandVisibility(CType(1, DevExpress.XtraPrinting.PrintingSystemCommand), DevExpress.XtraPrinting.CommandVisibility.All)
 
                     mSecondReport.CreateDocument()
 
@@ -363,6 +363,8 @@ Partial Public Class frmRun
             Me.mnu_Print.Enabled = True
         Catch ex As Exception
             LogError.Write(ex, "PrintReport")
+            Me.mnu_Print.Enabled = True
+            MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub OnDocumentCreated(ByVal Sender As Object, ByVal e As CreateAreaEventArgs)
@@ -399,6 +401,7 @@ Partial Public Class frmRun
             pairs.Sort(DevExpress.XtraPrinting.Native.BrickPagePairCollection.BrickComparer)
 
             For Each pair As DevExpress.XtraPrinting.BrickPagePair In pairs
+                If Not TypeOf pair.Brick Is TextBrick Then Continue For
                 Dim f As String = CType(pair.Brick, TextBrick).Text
                 Dim node As New BookmarkNode(f, pair.Brick, pair.Page)
                 document.BookmarkNodes.Add(node)
