@@ -67,7 +67,7 @@ Partial Public Class frmRun
 
             Me.Report.CurrentConnectionString = Me.CurrentConnectionString
 
-            If SQLString Is String.Empty Then
+            If String.IsNullOrEmpty(SQLString) Then
                 pnlCurrentWhereClause.Visible = False
                 lblCurrentWhereClause.Text = String.Empty
             Else

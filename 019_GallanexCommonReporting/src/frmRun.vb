@@ -127,7 +127,7 @@ Partial Public Class frmRun
             CanRun = True
 
             Report.CurrentConnectionString = Me.CurrentConnectionString
-            If Not SQLString Is String.Empty Then
+            If Not String.IsNullOrEmpty(SQLString) Then
                 Try
                     If Not Report.QueryString.ToUpper.IndexOf(" WHERE ") = -1 Then
                         ' Everything from the first " WHERE " on is dropped and SQLString is added
@@ -168,10 +168,10 @@ Partial Public Class frmRun
                     Report.QueryString = Report.QueryString.Substring(0, Report.QueryString.ToUpper.LastIndexOf(" WHERE ")).Trim()
                 End If
             Else
-                ' The query is upper-cased before splitting, so the rebuilt query is all upper
-                ' case, string literals included. Each SELECT is cut at its first " WHERE ".
+                ' The split ignores case, so the rebuilt query keeps its original case, string
+                ' literals included. Each SELECT is cut at its first " WHERE ".
                 ' SELECTs without one are kept whole.
-                Dim str() As String = Split(Report.QueryString.ToString.ToUpper, "UNION ALL ", -1, CompareMethod.Text)
+                Dim str() As String = Split(Report.QueryString.ToString, "UNION ALL ", -1, CompareMethod.Text)
                 For i As Integer = 0 To str.Length - 1
                     If Not str(i).ToUpper.IndexOf(" WHERE ") = -1 Then
                         str(i) = str(i).Substring(0, str(i).ToUpper.IndexOf(" WHERE ")).Trim()
@@ -194,7 +194,7 @@ Partial Public Class frmRun
                     Report.QueryString = Report.QueryString.Substring(0, Report.QueryString.ToUpper.LastIndexOf(" WHERE ")).Trim()
                 End If
             Else
-                Dim str() As String = Split(Report.QueryString.ToString.ToUpper, "UNION ", -1, CompareMethod.Text)
+                Dim str() As String = Split(Report.QueryString.ToString, "UNION ", -1, CompareMethod.Text)
                 For i As Integer = 0 To str.Length - 1
                     If Not str(i).ToUpper.IndexOf(" WHERE ") = -1 Then
                         str(i) = str(i).Substring(0, str(i).ToUpper.IndexOf(" WHERE ")).Trim()
@@ -233,7 +233,7 @@ Partial Public Class frmRun
                 MessageBox.Show(msgA, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 Dim MyfrmError As New frmErrorACTOLEDB(ex, Report.QueryString, Me.CurrentDatabase)
-                If MyfrmError.ShowDialog() = Windows.Forms.DialogResult.Yes Then
+                If MyfrmError.ShowDialog() = Windows.Forms.DialogResult.Yes AndAlso TypeOf ex Is OleDbException Then
                     Email.SendEmailviaOutLookSQL(CType(ex, OleDbException), Report.QueryString)
                 End If
             End If

@@ -108,7 +108,7 @@ Partial Public Class frmRun
                 Else
                     Dim frmError As frmErrorACTOLEDB
                     frmError = New frmErrorACTOLEDB(ex, Me.Report.QueryString)
-                    If frmError.ShowDialog() = Windows.Forms.DialogResult.Yes Then
+                    If frmError.ShowDialog() = Windows.Forms.DialogResult.Yes AndAlso TypeOf ex Is System.Data.OleDb.OleDbException Then
                         Email.SendEmailviaOutLookSQL(CType(ex, System.Data.OleDb.OleDbException), Me.Report.QueryString)
                     End If
                 End If
