@@ -54,7 +54,7 @@ Public Class frmSQLString
 
             ' "n0" groups thousands without decimals, so 12345 rows shows as "12,345" under an
             ' English culture.
-            If ShowCount Then MessageBox.Show("Query returned " & dt.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If ShowCount Then MessageBox.Show("Query returned " & dt.Rows.Count.ToString("n0") & " records.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Return True
 
