@@ -262,8 +262,8 @@ Partial Public Class usrFilterPanelDual
     Private Sub uiBtnClearCirteria_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClearCirteria.Click
         Try
             Me.GridEX.RootTable = Nothing
-            UpdateFilterEditor1()
             UpdatePanelUI()
+            UpdateFilterEditor1()
         Catch ex As Exception
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnClearCirteria_Click")
         End Try
@@ -325,7 +325,7 @@ Partial Public Class usrFilterPanelDual
                 Dim fld() As String = Split(QueryFields, ",", , CompareMethod.Binary)
 
                 For Each f As String In fld
-                    If f.Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) Or f.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or f.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
+                    If f.Trim.EndsWith(e.FilterCondition.Field.DataMember.ToUpper.Trim) Or f.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or f.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
                         If f.Contains("[GROUP]") Then
                             f = f.Replace("[GROUP]", "GROUP")
 
@@ -505,7 +505,7 @@ Partial Public Class usrFilterPanelDual
                         ElseIf FilterCondition.ConditionOperator = 6 Then
                             If Not FilterCondition.Value1 Is Nothing Then
                                 If Not FilterCondition.Value2 Is Nothing Then
-                                    str = str & " (" & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " BETWEEN '" & CType(FilterCondition.Value1, Date).ToString("yyyy/MM/dd") & "' AND '" & CType(FilterCondition.Value2, Date).ToString("yyyy/MM/dd") & "' ) "
+                                    str = str & " (CONVERT(""varchar""(8)," & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & ", 112) BETWEEN '" & CType(FilterCondition.Value1, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & CType(FilterCondition.Value2, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' ) "
                                 Else
 
                                 End If
@@ -531,7 +531,7 @@ Partial Public Class usrFilterPanelDual
                                 Case TypeCode.Boolean
                                     str = str & " = '" & strValue & "'"
                                 Case TypeCode.Decimal
-                                    str = " convert( " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & " , 'System.String') like '" & strValue & "%'"
+                                    str = " CONVERT(varchar(max), " & TableNameString & FilterDelimeter1 & fieldname & FilterDelimeter2 & ") like '" & strValue & "%'"
                                 Case Else
                                     str = str & " like '" & strValue & "%'"
                             End Select

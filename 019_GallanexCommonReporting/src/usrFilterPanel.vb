@@ -342,8 +342,8 @@ Public Class usrFilterPanel
             ' Dropping the root table discards the grid's filter and columns. UpdatePanelUI then
             ' sees RootTable as Nothing and retrieves a fresh structure.
             Me.GridEX.RootTable = Nothing
-            UpdateFilterEditor1()
             UpdatePanelUI()
+            UpdateFilterEditor1()
         Catch ex As Exception
             LogError.Write(ex, "uiBtnClearCirteria_Click")
         End Try
@@ -437,7 +437,7 @@ Public Class usrFilterPanel
                     ' Every matching item overwrites P, so the last match in the select list wins.
                     For i = 0 To arrstrQueryString.Length - 1
 
-                        If arrstrQueryString(i).Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) = True Or arrstrQueryString(i).Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") = True Or arrstrQueryString(i).Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) = True Then
+                        If arrstrQueryString(i).Trim.EndsWith(e.FilterCondition.Field.DataMember.ToUpper.Trim) = True Or arrstrQueryString(i).Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") = True Or arrstrQueryString(i).Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) = True Then
                             If arrstrQueryString(i).Contains("[GROUP]") Then
                                 arrstrQueryString(i) = arrstrQueryString(i).Replace("[GROUP]", "GROUP")
                             End If
@@ -527,7 +527,7 @@ Public Class usrFilterPanel
                         Me.Report.QueryString &= " WHERE " & GetFilterCondition(FilterEditor1.FilterCondition)
                     Else
                         Dim X As String = ""
-                        Me.Report.QueryString = GetFilterCondition(FilterEditor1.FilterCondition)
+                        Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.LastIndexOf("WHERE ")) & "WHERE " & GetFilterCondition(FilterEditor1.FilterCondition)
                     End If
                 End If
 
@@ -673,7 +673,7 @@ Public Class usrFilterPanel
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
                             If Not FilterCondition.Value1 Is Nothing Then
                                 If Not FilterCondition.Value2 Is Nothing Then
-                                    Criteria &= " (" & TableName & OpenBr & ColumnName & CloseBr & " BETWEEN '" & DirectCast(FilterCondition.Value1, System.DateTime).ToString("yyyy/MM/dd") & "' AND '" & DirectCast(FilterCondition.Value2, System.DateTime).ToString("yyyy/MM/dd") & "' ) "
+                                    Criteria &= "(CONVERT(""varchar""(8)," & TableName & OpenBr & ColumnName & CloseBr & ", 112) BETWEEN '" & DirectCast(FilterCondition.Value1, System.DateTime).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & DirectCast(FilterCondition.Value2, System.DateTime).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "')"
                                 End If
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
@@ -701,7 +701,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     Criteria &= " = '" & s1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    Criteria = " convert( " & TableName & OpenBr & ColumnName & CloseBr & " , 'System.String') like '" & s1.Replace("'", "''") & "%'"
+                                    Criteria = " CONVERT(varchar(max), " & TableName & OpenBr & ColumnName & CloseBr & ") like '" & s1.Replace("'", "''") & "%'"
                                 Case Else
                                     Criteria &= " like '" & s1.Replace("'", "''") & "%'"
                             End Select
@@ -711,7 +711,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     Criteria &= " = '" & s1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    Criteria = " convert( " & TableName & OpenBr & ColumnName & CloseBr & " , 'System.String') = '%" & s1.Replace("'", "''") & "'"
+                                    Criteria = " CONVERT(varchar(max), " & TableName & OpenBr & ColumnName & CloseBr & ") like '%" & s1.Replace("'", "''") & "'"
                                 Case Else
                                     Criteria &= " like '%" & s1.Replace("'", "''") & "'"
                             End Select
@@ -721,7 +721,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     Criteria &= " = '" & s1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    Criteria = " convert( " & TableName & OpenBr & ColumnName & CloseBr & " , 'System.String') = '%" & s1.Replace("'", "''") & "%'"
+                                    Criteria = " CONVERT(varchar(max), " & TableName & OpenBr & ColumnName & CloseBr & ") like '%" & s1.Replace("'", "''") & "%'"
                                 Case Else
                                     Criteria &= " like '%" & s1.Replace("'", "''") & "%'"
                             End Select
@@ -731,7 +731,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     Criteria &= " <> '" & s1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    Criteria = " convert( " & TableName & OpenBr & ColumnName & CloseBr & " , 'System.String') <> '%" & s1.Replace("'", "''") & "%'"
+                                    Criteria = " CONVERT(varchar(max), " & TableName & OpenBr & ColumnName & CloseBr & ") not like '%" & s1.Replace("'", "''") & "%'"
                                 Case Else
                                     Criteria &= " not like '%" & s1.Replace("'", "''") & "%'"
                             End Select
@@ -783,7 +783,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     Criteria &= " = '" & s1.Replace("'", "''") & "'"
                                 Case Else
-                                    Criteria &= " <= '" & s1.Replace("'", "''") & "' OR " & TableName & OpenBr & ColumnName & CloseBr & " >= '" & s2.Replace("'", "''") & "'"
+                                    Criteria = " (" & Criteria & " < '" & s1.Replace("'", "''") & "' OR " & TableName & OpenBr & ColumnName & CloseBr & " > '" & s2.Replace("'", "''") & "') "
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.In Then
                             ' At this point Criteria is only the column reference, which is
@@ -842,7 +842,7 @@ Public Class usrFilterPanel
                         ' empty groups leave no dangling AND or OR.
                         If Not CriteriaTemp = "" Then
                             ' The enum name is upper-cased, so And becomes AND.
-                            Criteria &= " " & Condition.LogicalOperator.ToString.ToUpper & " "
+                            If Not Criteria = "" Then Criteria &= " " & Condition.LogicalOperator.ToString.ToUpper & " "
                             Criteria &= CriteriaTemp
                         End If
 

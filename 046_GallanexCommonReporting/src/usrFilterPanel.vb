@@ -274,8 +274,8 @@ Public Class usrFilterPanel
     Private Sub uiBtnClearCirteria_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClearCirteria.Click
         Try
             Me.GridEX.RootTable = Nothing
-            UpdateFilterEditor1()
             UpdatePanelUI()
+            UpdateFilterEditor1()
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnClearCirteria_Click")
@@ -338,7 +338,7 @@ Public Class usrFilterPanel
                 Dim oneColumn As String
 
                 For Each oneColumn In Split(result, ",")
-                    If oneColumn.Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) Or
+                    If oneColumn.Trim.EndsWith(e.FilterCondition.Field.DataMember.ToUpper.Trim) Or
                         oneColumn.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or
                             oneColumn.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
 
@@ -616,7 +616,7 @@ Public Class usrFilterPanel
                                 Case TypeCode.Boolean
                                     FilterString = FilterString & " = '" & Value1 & "'"
                                 Case TypeCode.Decimal
-                                    FilterString = " convert( " & Query & "[" & TableFieldResource & "] , 'System.String') like '" & Value1 & "%'"
+                                    FilterString = " CONVERT(varchar(max), " & Query & "[" & TableFieldResource & "]) like '" & Value1 & "%'"
                                 Case Else
                                     FilterString = FilterString & " like '" & Value1 & "%'"
                             End Select
