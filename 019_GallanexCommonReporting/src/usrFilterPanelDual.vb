@@ -304,8 +304,8 @@ Partial Public Class usrFilterPanelDual
     Private Sub uiBtnClearCirteria_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnClearCirteria.Click
         Try
             Me.GridEX.RootTable = Nothing
-            UpdateFilterEditor1()
             UpdatePanelUI()
+            UpdateFilterEditor1()
         Catch ex As Exception
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnClearCirteria_Click")
         End Try
@@ -381,7 +381,7 @@ Partial Public Class usrFilterPanelDual
                 If True Then
                     For Each colstr As String In Split(columns, ",")
                         ' loop throough the column names to find the column of relevance
-                        If colstr.Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) Or colstr.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or colstr.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
+                        If colstr.Trim.EndsWith(e.FilterCondition.Field.DataMember.ToUpper.Trim) Or colstr.Trim.EndsWith("[" & e.FilterCondition.Field.DataMember.ToUpper.Trim & "]") Or colstr.Trim.EndsWith("." & e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
                             If colstr.Contains("[GROUP]") Then
                                 colstr = colstr.Replace("[GROUP]", "GROUP")
                             End If
@@ -473,7 +473,7 @@ Partial Public Class usrFilterPanelDual
                         Me.Report.QueryString = Me.Report.QueryString & " WHERE " & GetFilterCondition(Me.FilterEditor1.FilterCondition)
                     Else
                         Dim tmp As String = ""
-                        Me.Report.QueryString = GetFilterCondition(Me.FilterEditor1.FilterCondition)
+                        Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.LastIndexOf("WHERE ")) & "WHERE " & GetFilterCondition(Me.FilterEditor1.FilterCondition)
                     End If
                 End If
                 ' The root condition must be on the grid before SaveLayoutFile runs, so that the
@@ -543,15 +543,13 @@ Partial Public Class usrFilterPanelDual
 
                     ' Set FilterValue1 to the filter value.
                     If FilterCondition.Value1 Is Nothing = False Then
-                        ' Single quotes are doubled so the value can sit inside a quoted SQL
-                        ' literal.
+                        ' Single quotes are doubled later, where the value is placed inside a
+                        ' quoted SQL literal.
                         FilterValue1 = FilterCondition.Value1.ToString
-                        FilterValue1 = FilterValue1.Replace("'", "''")
                     End If
                     ' Set FilterValue2 to the second filter value.
                     If FilterCondition.Value2 Is Nothing = False Then
                         FilterValue2 = FilterCondition.Value2.ToString
-                        FilterValue2 = FilterValue2.Replace("'", "''")
                     End If
                     ' Set FieldName to the field name.
                     Dim FieldName As String
@@ -634,12 +632,12 @@ Partial Public Class usrFilterPanelDual
                                 ' Between search
                                 If Not FilterCondition.Value1 Is Nothing Then
                                     If Not FilterCondition.Value2 Is Nothing Then
-                                        ' Between on dates compares the raw column against
-                                        ' yyyy/MM/dd strings instead of style 112 text. Value1 and
+                                        ' Between on dates compares style 112 text of the column
+                                        ' against yyyyMMdd strings. Value1 and
                                         ' Value2 must be Date values, or DirectCast throws and the
                                         ' whole condition becomes empty. With only one value, no
                                         ' text is produced.
-                                        SqlStatement &= " (" & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyy/MM/dd") & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyy/MM/dd") & "' ) "
+                                        SqlStatement &= " (CONVERT(""varchar""(8)," & TableNamePre & ValueDate3 & FieldName & ValueDate4 & ", 112) BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' ) "
                                     Else
                                         ' If the user selects Between, but does not provide a second
                                         ' value, a default condition appears in the FilterCondition
@@ -689,7 +687,7 @@ Partial Public Class usrFilterPanelDual
                                     ' These Decimal branches rebuild the whole expression from the
                                     ' start with "=" rather than "&=". That replaces the column
                                     ' text appended above so the convert call can wrap it.
-                                    SqlStatement = " convert( " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " , 'System.String') like '" & FilterValue1.Replace("'", "''") & "%'"
+                                    SqlStatement = " CONVERT(varchar(max), " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & ") like '" & FilterValue1.Replace("'", "''") & "%'"
                                 Case Else
                                     SqlStatement &= " like '" & FilterValue1.Replace("'", "''") & "%'"
                             End Select
@@ -699,7 +697,7 @@ Partial Public Class usrFilterPanelDual
                                 Case TypeCode.Boolean
                                     SqlStatement &= " = '" & FilterValue1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    SqlStatement = " convert( " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " , 'System.String') = '%" & FilterValue1.Replace("'", "''") & "'"
+                                    SqlStatement = " CONVERT(varchar(max), " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & ") like '%" & FilterValue1.Replace("'", "''") & "'"
                                 Case Else
                                     SqlStatement &= " like '%" & FilterValue1.Replace("'", "''") & "'"
                             End Select
@@ -709,7 +707,7 @@ Partial Public Class usrFilterPanelDual
                                 Case TypeCode.Boolean
                                     SqlStatement &= " = '" & FilterValue1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    SqlStatement = " convert( " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " , 'System.String') = '%" & FilterValue1.Replace("'", "''") & "%'"
+                                    SqlStatement = " CONVERT(varchar(max), " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & ") like '%" & FilterValue1.Replace("'", "''") & "%'"
                                 Case Else
                                     SqlStatement &= " like '%" & FilterValue1.Replace("'", "''") & "%'"
 
@@ -721,14 +719,14 @@ Partial Public Class usrFilterPanelDual
                                 Case TypeCode.Boolean
                                     SqlStatement &= " <> '" & FilterValue1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    SqlStatement = " convert( " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " , 'System.String') <> '%" & FilterValue1.Replace("'", "''") & "%'"
+                                    SqlStatement = " CONVERT(varchar(max), " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & ") not like '%" & FilterValue1.Replace("'", "''") & "%'"
                                 Case Else
                                     SqlStatement &= " not like '%" & FilterValue1.Replace("'", "''") & "%'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.Equal Then
 
-                            SqlStatement &= "='" & FilterValue1 & "'"
+                            SqlStatement &= "='" & FilterValue1.Replace("'", "''") & "'"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.NotEqual Then
 
@@ -791,10 +789,10 @@ Partial Public Class usrFilterPanelDual
                                 Case TypeCode.Boolean
                                     SqlStatement &= " = '" & FilterValue1.Replace("'", "''") & "'"
                                 Case Else
-                                    ' NotBetween is written as "<= v1 OR col >= v2" without
-                                    ' surrounding parentheses. The parent level adds parentheses
+                                    ' NotBetween is written as "< v1 OR col > v2" inside its
+                                    ' own parentheses. The parent level adds parentheses
                                     ' only for nodes that have children.
-                                    SqlStatement &= " <= '" & FilterValue1.Replace("'", "''") & "' OR " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " >= '" & FilterValue2.Replace("'", "''") & "'"
+                                    SqlStatement = " (" & SqlStatement & " < '" & FilterValue1.Replace("'", "''") & "' OR " & TableNamePre & ValueDate3 & FieldName & ValueDate4 & " > '" & FilterValue2.Replace("'", "''") & "' ) "
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.In Then
@@ -852,7 +850,7 @@ Partial Public Class usrFilterPanelDual
                             ChildSQLStatement = ChildSQLStatement & ")"
                         End If
                         If ChildSQLStatement <> "" Then
-                            SqlStatement &= " " & FilterCondition2.LogicalOperator.ToString.ToUpper & " "
+                            If SqlStatement <> "" Then SqlStatement &= " " & FilterCondition2.LogicalOperator.ToString.ToUpper & " "
                             SqlStatement = SqlStatement & ChildSQLStatement
                         End If
                     Next
