@@ -140,15 +140,15 @@ Public Class Form1
             ' Removing "Plugins" from "...\Act for Windows\Plugins" leaves "...\Act for Windows\",
             ' so the file name can be appended directly.
             If System.IO.File.Exists(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE) Then
-                ' Major version 17 always prompts. Other versions prompt only when major is at
-                ' least 16 and minor is at least 1, e.g. 16.1 or 18.2. Version 16.0 deletes
+                ' Major version 17 always prompts. Other versions prompt when major is above
+                ' 16, or is 16 with minor at least 1, e.g. 16.1, 18.0 or 18.2. Version 16.0 deletes
                 ' without asking. No is the default button.
                 If System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMajorPart = 17 Then
                     If MessageBox.Show("Reset all add-ons in act! add-on manager?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.No Then
                         Exit Sub
                     End If
                 Else
-                    If System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMajorPart >= 16 AndAlso System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMinorPart >= 1 Then
+                    If System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMajorPart > 16 OrElse (System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMajorPart = 16 AndAlso System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Windows.Forms.Application.StartupPath.Replace("Plugins", "") + actFileDescriptionEXE).FileMinorPart >= 1) Then
                         'for act 15.1 and exe version 16.1
                         If MessageBox.Show("Reset all add-ons in act! add-on manager?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.No Then
                             Exit Sub
