@@ -206,10 +206,11 @@ Public Class Notification
                     End If
 
                     Try
-                        Dim q As New IO.FileStream(fileName, IO.FileMode.Open)
                         Dim val As Act.Framework.Lookups.Criteria() = Nothing
-                        val = HostFramework.Lookups.LoadLookupCriteria(q)
-                        q.Close()
+                        Using q As New IO.FileStream(fileName, IO.FileMode.Open)
+                            val = HostFramework.Lookups.LoadLookupCriteria(q)
+                            q.Close()
+                        End Using
                         Dim lookup As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(val, True, True)
                         l_list = lookup.GetContacts(Nothing)
 
@@ -225,6 +226,11 @@ Public Class Notification
             If row("Action_Group").ToString.StartsWith("SELECT") Then
                 totalupdates = l_set.Tables(0).Rows.Count
             Else
+                If l_list Is Nothing Then
+                    lLogFile.Record("ERROR: NO CONTACT LIST")
+                    lReturnValue.ErrorMessage = "ERROR: NO CONTACT LIST"
+                    Return lReturnValue
+                End If
                 totalupdates = l_list.Count
             End If
             Try
@@ -293,6 +299,7 @@ Public Class Notification
                 End If
             End If
 
+            Try
             Dim listsPreferences As Gallanex.Common.DocEngine.PreferencesDataSet = New Gallanex.Common.DocEngine.PreferencesDataSet(Utilities.GallanexEnumorators.GetPreferencePath & "\" & Utilities.GallanexEnumorators.GallanexSupportFolder & "\Gallanex.Common.DocEngine\")
             'LOOP
             Dim emailcount As Integer = 0
@@ -414,20 +421,23 @@ Public Class Notification
                     End If
 
 
+                    emailcount += 1
                     If emailcount >= totalupdates Then
                         Exit For
                     End If
                 Next
             End If
-
+            Finally
             If Not oApplicationWord Is Nothing Then
                 oApplicationWord.Quit()
                 oApplicationWord = Nothing
             End If
+            End Try
 
 
             lLogFile.Record("UPDATED " & totalupdates.ToString & " contacts")
             progressForm.Hide()
+            progressForm.Dispose()
             progressForm = Nothing
             Return lReturnValue
         Catch ex As Exception
