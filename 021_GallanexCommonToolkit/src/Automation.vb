@@ -116,8 +116,11 @@ Public Class Automation
 
                     Dim aryCriteria() As Act.Framework.Lookups.Criteria = Nothing
                     'Load it  
-                    aryCriteria = HostFramework.Lookups.LoadLookupCriteria(oFilestream)
-                    oFilestream.Close()
+                    Try
+                        aryCriteria = HostFramework.Lookups.LoadLookupCriteria(oFilestream)
+                    Finally
+                        oFilestream.Close()
+                    End Try
 
                     Dim ContactLookup = HostFramework.Lookups.LookupContactsReplace(aryCriteria, True, True)
 
@@ -130,6 +133,11 @@ Public Class Automation
                     LogActionFile.Record("ERROR GetContacts:" & ex.Message)
 
                 End Try
+            End If
+
+            If lstContacts Is Nothing Then
+                LogActionFile.Record("ERROR: NO CONTACTS LOADED")
+                Return False
             End If
 
             Dim AutoSendUpdate As Boolean = True
@@ -458,13 +466,13 @@ Public Class Automation
 
             Dim Product As Boolean = nRow("Opportunity_AddProducts")
             Dim ProductName As String = nRow("Opportunity_Product")
-            ' Quantity, cost, price and discount are held as Int32, so fractional values are
-            ' rounded by VB conversion, which rounds halves to even. Example: a price of 19.99
-            ' becomes 20, and 2.5 becomes 2.
+            ' Quantity is held as Int32, so a fractional quantity is rounded by VB conversion,
+            ' which rounds halves to even. Example: 2.5 becomes 2. Cost, price and discount keep
+            ' their decimal places.
             Dim Quantity As Int32 = nRow("Opportunity_Quantity")
-            Dim Cost As Int32 = nRow("Opportunity_Cost")
-            Dim Price As Int32 = nRow("Opportunity_Price")
-            Dim Discount As Int32 = nRow("Opportunity_Discount")
+            Dim Cost As Decimal = nRow("Opportunity_Cost")
+            Dim Price As Decimal = nRow("Opportunity_Price")
+            Dim Discount As Decimal = nRow("Opportunity_Discount")
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
             Dim Opportunity As Opportunity = Nothing
@@ -536,10 +544,10 @@ Public Class Automation
         ' Not extended, so the anchor settings are ignored: the activity starts at 9:00am today
         ' with zero length. A scheduledFor that is not a GUID leaves the contact's record manager
         ' as organizer.
-        ActionActivity(hostFramework, type, False, regarding, "", "", 0, 0, "", type, notes, scheduledFor, contact, Nothing)
+        ActionActivity(hostFramework, type, False, regarding, "", "", 0, 0, "", priority, notes, scheduledFor, contact, Nothing)
     End Function
     Public Shared Function CreateActivity(ByVal hostFramework As Act.Framework.ActFramework, ByVal contact As Act.Framework.Contacts.Contact, ByVal type As String, ByVal priority As String) As Boolean
-        ActionActivity(hostFramework, type, False, "", "", "", 0, 0, "", type, "", "", contact, Nothing)
+        ActionActivity(hostFramework, type, False, "", "", "", 0, 0, "", priority, "", "", contact, Nothing)
     End Function
     ''' <summary>
     ''' Same defaults, with an empty regarding.
@@ -733,9 +741,10 @@ Public Class Automation
                         End If
                     Case Else
                         Dim tempDate As Date
-                        ' A field value equal to Date's default falls back to today before the
-                        ' offset is added.
-                        tempDate = getFieldValue(HostFramework, contact, Activity_AnchorField, "")
+                        ' An empty field value, or one equal to Date's default, falls back to
+                        ' today before the offset is added.
+                        Dim anchorValue As Object = getFieldValue(HostFramework, contact, Activity_AnchorField, "")
+                        If anchorValue IsNot Nothing AndAlso anchorValue.ToString <> String.Empty Then tempDate = anchorValue
                         If tempDate = Nothing Then
                             tempDate = Now.Date
                         End If
@@ -797,6 +806,7 @@ Public Class Automation
             Next
             ' <<Field>> tokens in regarding are merged from this contact.
             oActivity.Regarding = MergeStringUsingBrackets(HostFramework, Activity_Regarding, "<<", ">>", contact, "")
+            oActivity.Details = Activity_Notes
 
             oActivity.IsTimeless = anchorTimeless
             oActivity.Update()
@@ -879,12 +889,11 @@ Public Class Automation
 
                 Letters.ProgressBarClose()
 
-
+                If logfile IsNot Nothing Then
+                    logfile.Record("Printed: " + sFileName + " for " + cContact.FullName)
+                End If
             Else
                 logfile.Record("Error: " & sFileName & " does not exiist " + cContact.FullName)
-            End If
-            If logfile IsNot Nothing Then
-                logfile.Record("Printed: " + sFileName + " for " + cContact.FullName)
             End If
         Catch ex As Exception
             If logfile IsNot Nothing Then
@@ -1129,7 +1138,12 @@ Public Class Automation
             If File.Exists(sSharedLetterFolder & sEmailTemplate) Then
                 ' The temp file name only supplies a unique base name for the merged .htm, so
                 ' successive contacts do not overwrite each other's output.
-                result = Letters.MergeTemplate(oWord, sSharedLetterFolder & sEmailTemplate, System.IO.Path.GetTempPath, Utilities.Computer.JustFileName(System.IO.Path.GetTempFileName), ".HTM", blnSilent, oPRINT_PRE, isProgressUsed, isPdfMerge, includeTasks)
+                Dim sTempBaseFile As String = System.IO.Path.GetTempFileName
+                result = Letters.MergeTemplate(oWord, sSharedLetterFolder & sEmailTemplate, System.IO.Path.GetTempPath, Utilities.Computer.JustFileName(sTempBaseFile), ".HTM", blnSilent, oPRINT_PRE, isProgressUsed, isPdfMerge, includeTasks)
+                Try
+                    File.Delete(sTempBaseFile)
+                Catch ex As Exception
+                End Try
 
                 ' The body is read before the merged .htm is deleted. The image folder beside it
                 ' is not deleted here; it is read below, and only its path string depends on the
@@ -1336,7 +1350,7 @@ Public Class Automation
             strTo = String.Empty
             If toList IsNot Nothing Then
                 For Each toEmail As String In toList
-                    Dim clause1 As String = IIf(strTo <> String.Empty, " ; " + toEmail, toEmail)
+                    Dim clause1 As String = IIf(strTo <> String.Empty, ", " + toEmail, toEmail)
                     strTo = strTo + clause1
                 Next
             End If
@@ -1345,7 +1359,7 @@ Public Class Automation
 
             If ccList IsNot Nothing Then
                 For Each ccEmail As String In ccList
-                    Dim clause2 As String = IIf(strCC <> String.Empty, " ; " + ccEmail, ccEmail)
+                    Dim clause2 As String = IIf(strCC <> String.Empty, ", " + ccEmail, ccEmail)
                     strCC = strCC + clause2
                 Next
             End If
@@ -1355,7 +1369,7 @@ Public Class Automation
 
             If bccList IsNot Nothing Then
                 For Each bccEmail As String In bccList
-                    Dim clause2 As String = IIf(strBCC <> String.Empty, " ; " + bccEmail, bccEmail)
+                    Dim clause2 As String = IIf(strBCC <> String.Empty, ", " + bccEmail, bccEmail)
                     strBCC = strBCC + clause2
                 Next
             End If
