@@ -162,6 +162,7 @@ Public Class MSSQLConnectionForm
 #Region " Connection "
 
     Private Sub uiBtnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSearch.Click
+        cboServerName.Items.Clear()
         LoadServers()
         cboServerName.DroppedDown = True
     End Sub
@@ -198,6 +199,7 @@ Public Class MSSQLConnectionForm
 
             MsgBox(exp.Message, MsgBoxStyle.Exclamation, "Error!")
         Finally
+            Cursor = Cursors.Default
             row = Nothing
             servers = Nothing
         End Try
@@ -253,8 +255,8 @@ Public Class MSSQLConnectionForm
         txtPadFile.Visible = Not radOther.Checked
         uiBtnPadFile.Visible = Not radOther.Checked
 
-        textBoxLogin.Enabled = Not radOther.Checked
-        textBoxPassword.Enabled = Not radOther.Checked
+        textBoxLogin.Enabled = Not radOther.Checked OrElse comboBoxAuthentication.SelectedIndex <> 0
+        textBoxPassword.Enabled = Not radOther.Checked OrElse comboBoxAuthentication.SelectedIndex <> 0
     End Sub
 
     Public Property ConnectionString() As String = ""
