@@ -12,14 +12,6 @@ Imports Xunit
 ''' </summary>
 Public Class AutomationRunTests
 
-    Private Shared Function LogOn() As Act.UI.ActApplication
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AutomationRunTests).Assembly.Location), "sample.xml"), File)
-        Dim App As New Act.UI.ActApplication
-        App.Logon(File, "Alex Reed", "")
-        Return App
-    End Function
-
     Private Shared Function Customer(ByVal Framework As Act.Framework.ActFramework) As Act.Framework.Contacts.Contact
         Return Framework.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).Single(Function(c) c.FullName = "Lee Carter")
     End Function
@@ -27,7 +19,7 @@ Public Class AutomationRunTests
     ''' <summary>An activity a script creates with a priority and notes has that priority and those notes.</summary>
     <Fact>
     Public Sub CreatedActivityKeepsItsPriorityAndNotes()
-        Dim App As Act.UI.ActApplication = LogOn()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
         Try
             Dim Framework As Act.Framework.ActFramework = App.ActFramework
             Automation.CreateActivity(Framework, Customer(Framework), "Call", "Low", "Script call", "Ask about the order", "")
@@ -42,7 +34,7 @@ Public Class AutomationRunTests
     ''' <summary>An opportunity rule adds its product with the cost, price and discount of the rule, cents included.</summary>
     <Fact>
     Public Sub OpportunityRuleKeepsTheProductsCents()
-        Dim App As Act.UI.ActApplication = LogOn()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
         Try
             Dim Framework As Act.Framework.ActFramework = App.ActFramework
             Dim row As DataRow = New Preferences_Impact(GallanexEnumorators.GetPreferencePath & "\" & GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\",

@@ -9,7 +9,7 @@ Imports Xunit
 ''' </summary>
 Public Class DocEngineTests
 
-    Private Shared Function LogOn() As Act.UI.ActApplication
+    Friend Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(DocEngineTests).Assembly.Location), "sample.xml"), File)
         Dim App As New Act.UI.ActApplication

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Toolkit
 Imports Gallanex.Common.Utilities
@@ -10,10 +9,7 @@ Public Class NotificationRunTests
     ''' <summary>A notification over the Customers group (two contacts) with a send count of 1 updates one contact.</summary>
     <Fact>
     Public Sub GroupNotificationUpdatesNoMoreContactsThanItsSendCount()
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(NotificationRunTests).Assembly.Location), "sample.xml"), File)
-        Dim App As New Act.UI.ActApplication
-        App.Logon(File, "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
         Try
             Dim Framework As Act.Framework.ActFramework = App.ActFramework
             ' The preferences the run reads (as Notification.OnSchedule makes them).

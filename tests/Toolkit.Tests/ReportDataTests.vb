@@ -11,7 +11,7 @@ Imports Xunit
 ''' </summary>
 Public Class ReportDataTests
 
-    Private Shared Function LogOn() As Act.Framework.ActFramework
+    Friend Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportDataTests).Assembly.Location), "sample.xml"), File)
         Dim Framework As New Act.Framework.ActFramework
@@ -19,7 +19,7 @@ Public Class ReportDataTests
         Return Framework
     End Function
 
-    Private Shared Function NewReport(ByVal Framework As Act.Framework.ActFramework, ByVal Query As String) As String
+    Friend Shared Function NewReport(ByVal Framework As Act.Framework.ActFramework, ByVal Query As String) As String
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "rr-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Dim File As String = Path.Combine(Folder, "Riverton.repx")
@@ -62,8 +62,17 @@ Public Class ReportDataTests
     ''' </summary>
     <Fact>
     Public Sub ReportRunPreviewsTheSampleRows()
+        Assert.Equal({"Contact,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Lee Carter,Riverton", "Pat Nguyen,Lakeside", "Sam Ortiz,Riverton"},
+                     PreviewOf("SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY FROM CONTACT ORDER BY CONTACT.CONTACT"))
+    End Sub
+
+    ''' <summary>
+    ''' Runs a new report of the query given from the Reports list (Report.RunReport with the framework's connection, as
+    ''' usrViewReports' Run does) and returns the rows of its Print Preview page, as CSV lines.
+    ''' </summary>
+    Friend Shared Function PreviewOf(ByVal Query As String) As String()
         Dim Framework As Act.Framework.ActFramework = LogOn()
-        Dim File As String = NewReport(Framework, "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY FROM CONTACT ORDER BY CONTACT.CONTACT")
+        Dim File As String = NewReport(Framework, Query)
         Dim Preview As String = Path.Combine(Path.GetDirectoryName(File), "preview.csv")
         OnWindow("frmRun", Sub(F)
                                Dim Ribbon As Control = Find(F, "RibbonControl1")
@@ -73,8 +82,8 @@ Public Class ReportDataTests
                                F.Close()
                            End Sub)
         Report.RunReport(Framework.CurrentACTOLEDB2, Framework.CurrentDatabase, File, Data.SecurityRoles.Administrator, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Impact, Nothing)
-        Assert.Equal({"Contact,BUSINESS_CITY", "Alex Reed,Springfield", "Dana Moss,Springfield", "Lee Carter,Riverton", "Pat Nguyen,Lakeside", "Sam Ortiz,Riverton"}, IO.File.ReadAllLines(Preview))
-    End Sub
+        Return IO.File.ReadAllLines(Preview)
+    End Function
 
     ''' <summary>The designer opens a report on the sample database: its data source holds the columns of its query.</summary>
     <Fact>

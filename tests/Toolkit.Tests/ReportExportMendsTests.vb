@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
 Imports Xunit
@@ -9,18 +8,10 @@ Imports Xunit
 ''' </summary>
 Public Class ReportExportMendsTests
 
-    Private Shared Function LogOn() As Act.Framework.ActFramework
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportExportMendsTests).Assembly.Location), "sample.xml"), File)
-        Dim Framework As New Act.Framework.ActFramework
-        Framework.LogOn(File, "Alex Reed", "")
-        Return Framework
-    End Function
-
     ''' <summary>A report whose query ends in ORDER BY, run with a filter (as a subreport's script sets it), prints the filtered rows.</summary>
     <Fact>
     Public Sub ReportFilterJoinsASortedQuery()
-        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim Framework As Act.Framework.ActFramework = ReportDataTests.LogOn()
         Using R As New XtraReportACT()
             R.CurrentConnectionString = Framework.CurrentACTOLEDB2
             R.CurrentDatabase = Framework.CurrentDatabase
@@ -35,7 +26,7 @@ Public Class ReportExportMendsTests
     ''' <summary>A table read with no query of its own (all its fields, as an automatic run of such a report reads it) has its key column.</summary>
     <Fact>
     Public Sub TableReadWithoutAQueryKeepsItsKey()
-        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim Framework As Act.Framework.ActFramework = ReportDataTests.LogOn()
         Dim Result As DataSet = Data.GetDataSet(Framework.CurrentACTOLEDB2, Framework.CurrentDatabase, "", "", "CONTACT", False, False, True)
         Assert.True(Result.Tables(0).Columns.Contains("CONTACTID"))
     End Sub

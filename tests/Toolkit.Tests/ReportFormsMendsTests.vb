@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Reflection
 Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
@@ -63,10 +62,7 @@ Public Class ReportFormsMendsTests
     ''' </summary>
     <Fact>
     Public Sub CriteriaOfTwoConditionsFilterTheReportsRows()
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(ReportFormsMendsTests).Assembly.Location), "sample.xml"), File)
-        Dim Framework As New Act.Framework.ActFramework
-        Framework.LogOn(File, "Alex Reed", "")
+        Dim Framework As Act.Framework.ActFramework = ReportDataTests.LogOn()
         Dim Query As String = "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY, CONTACT.COMPANYNAME FROM CONTACT"
         Dim Report As New XtraReportACT With {.CurrentConnectionString = Framework.CurrentACTOLEDB2, .CurrentDatabase = Framework.CurrentDatabase, .QueryString = Query, .QueryTableName = "CONTACT"}
         Dim Statistics As New ActiveDatabaseSoftware.ActiveQueryBuilder.QueryStatistics
