@@ -570,7 +570,6 @@ Public Class frmSelectColumnsTaskList
             ' events. Rebinding is what makes the ListBox show in-place edits to mAvailableFields.
             lbAvail.DataSource = Nothing
             If Not mAvailableFields Is Nothing Then
-                If lbAvail.Sorted = True Then lbAvail.Sorted = False
                 Dim sort As New Sorting.ColumnKeySort(System.Globalization.CultureInfo.InvariantCulture.CompareInfo, System.Globalization.CompareOptions.StringSort)
                 ' The available list is sorted before binding so that list indices match
                 ' mAvailableFields.

@@ -588,7 +588,6 @@ Public Class frmSelectColumnsTaskList
 
             lbAvail.DataSource = Nothing
             If Not mAvailableFields Is Nothing Then
-                If lbAvail.Sorted Then lbAvail.Sorted = False
                 Dim oSort As New Sorting.ColumnKeySort(System.Globalization.CultureInfo.InvariantCulture.CompareInfo, System.Globalization.CompareOptions.StringSort)
                 ' Sorts the list itself, not just the view, so lbAvail indexes stay equal to
                 ' mAvailableFields indexes.

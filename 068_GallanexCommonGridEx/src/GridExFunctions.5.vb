@@ -207,21 +207,20 @@ Partial Public Class GridExFunctions
                                     ' and D+1 minus one tick (100 ns), so times within that day still
                                     ' match; a typed comparison is applied against that day.
                                     Dim dateA As Date = Date.Parse(row.Item("fieldvalue"))
-                                    Dim dateB As Date = Date.Parse(row.Item("fieldvalue"))
-                                    dateB = dateB.AddDays(1)
+                                    Dim dateB As Date = dateA.AddDays(1).Subtract(New TimeSpan(1))
                                     Select Case row.Item("operator").ToString
                                         Case "1"
-                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.NotBetween, dateA, dateB.Subtract(New TimeSpan(1)))
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.NotBetween, dateA, dateB)
                                         Case "2"
-                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.GreaterThan, dateB.Subtract(New TimeSpan(1)))
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.GreaterThan, dateB)
                                         Case "5"
-                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.LessThanOrEqualTo, dateB.Subtract(New TimeSpan(1)))
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.LessThanOrEqualTo, dateB)
                                         Case "3"
                                             filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.LessThan, dateA)
                                         Case "4"
                                             filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.GreaterThanOrEqualTo, dateA)
                                         Case Else
-                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.Between, dateA, dateB.Subtract(New TimeSpan(1)))
+                                            filterCondition_v2 = New GridEXFilterCondition(column, Janus.Windows.GridEX.ConditionOperator.Between, dateA, dateB)
                                     End Select
 
                                 End If

@@ -596,9 +596,6 @@ Public Class frmSelectColumnsTaskList
                 ' ListBox re-read the list after it has been changed.
                 .DataSource = Nothing
                 If mAvailableFields IsNot Nothing Then
-                    If .Sorted = True Then
-                        .Sorted = False
-                    End If
                     Dim comparer As Sorting.ColumnKeySort
                     comparer = New Sorting.ColumnKeySort( _
                         System.Globalization.CultureInfo.InvariantCulture.CompareInfo, _
