@@ -519,8 +519,6 @@ Partial Public Class frmImportFromEntity
             ' exception, the handler below sets it. The count excludes Record Manager failures.
             gIntErrors = i
 
-            Me.BeginInvoke(New MethodInvoker(AddressOf HideImportProgress))
-
         Catch ex As Exception
             ' Any exception outside the per-field handlers lands here and ends the remaining rows.
             ' It is always written to the error log and counted; the details below need LogFile.
@@ -534,10 +532,5 @@ Partial Public Class frmImportFromEntity
 
         End Try
 
-    End Sub
-
-    Private Sub HideImportProgress()
-        Me.ProgressBar1.Visible = False
-        Me.lblProgress.Visible = False
     End Sub
 End Class

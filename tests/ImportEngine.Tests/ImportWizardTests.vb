@@ -6,12 +6,12 @@ Imports Gallanex.Common.ImportEngine
 
 Public Class ImportWizardTests
 
-    ''' <summary>The sample data with a custom table (ORDERS, attached to contacts) that the wizard imports beside the contacts.</summary>
-    Private Shared Function DataWithCustomTable() As String
+    ''' <summary>The sample data with a custom table (ORDERS, attached to contacts or the parent given) that the wizard imports beside the records.</summary>
+    Friend Shared Function DataWithCustomTable(Optional ByVal Parent As Integer = 1) As String
         Dim File As String = Host.SampleCopy()
         Dim Xml As String = IO.File.ReadAllText(File)
         Xml = Xml.Replace("</ActDatabase>",
-            "  <CustomTable><ID>" & Guid.NewGuid().ToString() & "</ID><Name>ORDERS</Name><DisplayName>Orders</DisplayName><ParentEntity>1</ParentEntity></CustomTable>" & vbLf &
+            "  <CustomTable><ID>" & Guid.NewGuid().ToString() & "</ID><Name>ORDERS</Name><DisplayName>Orders</DisplayName><ParentEntity>" & Parent & "</ParentEntity></CustomTable>" & vbLf &
             "  <Field><ID>" & Guid.NewGuid().ToString() & "</ID><Table>ORDERS</Table><Column>Product</Column><DisplayName>Product</DisplayName><Alias>Product</Alias><DataType>Character</DataType></Field>" & vbLf &
             "</ActDatabase>")
         IO.File.WriteAllText(File, Xml)

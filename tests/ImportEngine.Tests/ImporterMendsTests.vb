@@ -11,9 +11,7 @@ Public Class ImporterMendsTests
     ''' parent, the first column the key; returns the saved data.
     ''' </summary>
     Private Shared Function Import(ByVal Table As String, ByVal Parent As Integer, ByVal Lines As String) As DataSet
-        Dim Data As String = Host.SampleCopy()
-        File.WriteAllText(Data, File.ReadAllText(Data).Replace("</ActDatabase>",
-            "  <CustomTable><ID>" & Guid.NewGuid().ToString() & "</ID><Name>ORDERS</Name><DisplayName>Orders</DisplayName><ParentEntity>" & Parent & "</ParentEntity></CustomTable>" & vbLf & "</ActDatabase>"))
+        Dim Data As String = ImportWizardTests.DataWithCustomTable(Parent)
         Dim Csv As String = Path.Combine(Path.GetDirectoryName(Data), "ids.csv")
         File.WriteAllText(Csv, Lines)
         Using App As New Act.UI.ActApplication
