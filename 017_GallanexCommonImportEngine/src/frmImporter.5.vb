@@ -197,7 +197,7 @@ Partial Public Class frmImporter
                                 If dr.Item(3) = True Then
 
                                     If dr.Item(2).ToString.ToUpper = UCase(gStrTableName) + "ID" Then
-                                        SubentityField.Add(dr.Item(2))
+                                        SubentityField.Add(gStrTableName + "ID")
                                     Else
                                         SubentityField.Add(CustomSubEntity.GetFieldDescriptorByANYString(dr.Item(2), CustomSubEntity.GetEntityManager(HostFramework, dr.Item(1))))
                                     End If
