@@ -40,9 +40,6 @@ Public Class frmSQLString
             End If
 
             Return True
-        Catch er As OleDb.OleDbException
-            MessageBox.Show(er.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
-            Global.Gallanex.Common.Utilities.LogError.Write(er, "uiBtnView_Click")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnView_Click")

@@ -209,7 +209,6 @@ Public Class Notification
                         Dim val As Act.Framework.Lookups.Criteria() = Nothing
                         Using q As New IO.FileStream(fileName, IO.FileMode.Open)
                             val = HostFramework.Lookups.LoadLookupCriteria(q)
-                            q.Close()
                         End Using
                         Dim lookup As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(val, True, True)
                         l_list = lookup.GetContacts(Nothing)
