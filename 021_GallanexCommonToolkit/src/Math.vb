@@ -141,6 +141,8 @@ Public Class Math
 
                                     txtExpression = txtExpression.Replace("[" & sFieldName & "]", sValue)
 
+                                Case Else
+                                    Continue For
                             End Select
 
                         Loop
@@ -154,11 +156,11 @@ Public Class Math
                                     UpdateContact(HostApplication, HostFramework, CurrentContact, objResultsFieldDescriptor, cRow, objResults, isTxtExpressionGood)
                                 End If
                             Else
-                                Return Nothing
+                                Continue For
                             End If
 
                             If isTxtExpressionGood = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             Else
                                 Return Nothing
                             End If
@@ -304,6 +306,8 @@ Public Class Math
                                     End If
 
                                     txtExpression = txtExpression.Replace("[" & sFieldName & "]", sValue)
+                                Case Else
+                                    Continue For
                             End Select
 
                         Loop
@@ -317,11 +321,11 @@ Public Class Math
                                     UpdateCompany(HostApplication, HostFramework, CurrentCompany, objResultsFieldDescriptor, cRow, objResults, isTxtExpressionGood)
                                 End If
                             Else
-                                Return Nothing
+                                Continue For
                             End If
 
                             If isTxtExpressionGood = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             Else
                                 Return Nothing
                             End If
@@ -468,6 +472,8 @@ Public Class Math
                                     End If
 
                                     txtExpression = txtExpression.Replace("[" & sFieldName & "]", sValue)
+                                Case Else
+                                    Continue For
                             End Select
 
                         Loop
@@ -481,11 +487,11 @@ Public Class Math
                                     UpdateGroup(HostApplication, HostFramework, CurrentGroup, objResultsFieldDescriptor, cRow, objResults, isTxtExpressionGood)
                                 End If
                             Else
-                                Return Nothing
+                                Continue For
                             End If
 
                             If isTxtExpressionGood = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             Else
                                 Return Nothing
                             End If
@@ -635,6 +641,8 @@ Public Class Math
 
                                     txtExpression = txtExpression.Replace("[" & sFieldName & "]", sValue)
 
+                                Case Else
+                                    Continue For
                             End Select
 
                         Loop
@@ -648,11 +656,11 @@ Public Class Math
                                     UpdateOpportunity(HostApplication, HostFramework, CurrentOpportunity, objResultsFieldDescriptor, cRow, objResults, isTxtExpressionGood)
                                 End If
                             Else
-                                Return Nothing
+                                Continue For
                             End If
 
                             If isTxtExpressionGood = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             Else
                                 Return Nothing
                             End If
@@ -774,7 +782,7 @@ Public Class Math
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(10, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(12, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Then
-                                                        sValue = "#" & objF.GetValue(CurrentContact).ToString() & "#"
+                                                        sValue = "#" & objF.GetValue(CurrentContact).ToString().Replace("#", String.Empty) & "#"
                                                         If NewValue = Nothing Then
                                                             NewValue = "#12:00:00 PM#"
                                                         End If
@@ -818,7 +826,7 @@ Public Class Math
                                                     sValue = "0"
                                                 End If
 
-                                                If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                                If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                     NewValue = "0"
                                                 End If
 
@@ -829,6 +837,8 @@ Public Class Math
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
 
                                         ElseIf table.ToUpper = ACTData.GetTableName(ACTData.ACTTableName.Company) Or table.ToString.StartsWith("CUST_COMPANYTABLE") Then
+                                            isTxtExpressionGood = False
+                                            txtExpression = txtExpression.Replace("[" & f & "]", sValue)
                                             Continue Do
                                         Else
                                             isTxtExpressionGood = False
@@ -974,7 +984,7 @@ Public Class Math
                                                             sValue = Utilities.Strings.StripNonNumeric(objF.GetValue(CurrentCompany).ToString)
                                                         End If
 
-                                                        If NewValue.ToString = String.Empty Then
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                             NewValue = "0"
 
                                                         End If
@@ -983,20 +993,20 @@ Public Class Math
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(10, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(12, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Then
-                                                        sValue = "#" & objF.GetValue(CurrentCompany).ToString() & "#"
-                                                        If NewValue.ToString = String.Empty Then
+                                                        sValue = "#" & objF.GetValue(CurrentCompany).ToString().Replace("#", String.Empty) & "#"
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                             NewValue = "#12:00:00 PM#"
                                                         End If
                                                         NewValue = "#" & NewValue.ToString & "#"
                                                     Else
                                                         sValue = ToVBStringLiteral(objF.GetValue(CurrentCompany).ToString())
-                                                        NewValue = ToVBStringLiteral(NewValue.ToString)
+                                                        NewValue = ToVBStringLiteral(Convert.ToString(NewValue))
                                                     End If
 
                                                 Else
                                                     Select Case objF.ACTFieldType
                                                         Case CType(7, FieldDataType), CType(8, FieldDataType), CType(9, FieldDataType)
-                                                            If NewValue.ToString = String.Empty Then
+                                                            If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                                 NewValue = "0"
                                                             End If
                                                             NewValue = Utilities.Strings.StripNonNumeric(NewValue.ToString)
@@ -1005,9 +1015,9 @@ Public Class Math
                                                         Case Else
                                                             sValue = ControlChars.Quote & ControlChars.Quote
                                                             If NewValue = Nothing Then
-                                                                NewValue = ControlChars.Quote & ControlChars.Quote
+                                                                NewValue = String.Empty
                                                             End If
-                                                            NewValue = NewValue.ToString
+                                                            NewValue = ToVBStringLiteral(NewValue.ToString)
                                                     End Select
 
                                                 End If
@@ -1016,7 +1026,7 @@ Public Class Math
                                                     sValue = "0"
                                                 End If
 
-                                                If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                                If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                     NewValue = "0"
                                                 End If
 
@@ -1025,7 +1035,7 @@ Public Class Math
                                                 isTxtExpressionGood = False
                                             End If
 
-                                            If f.ToUpper = FieldName.ToUpper Or f.ToUpper = "TBL_COMPANY." & FieldName.ToUpper Then
+                                            If FieldName.ToUpper = sFieldName Or FieldName.ToUpper = sAliasName Or FieldName.ToUpper = sDisplayName Then
                                                 txtExpression = txtExpression.Replace("[" & f & "]", NewValue.ToString)
                                             Else
                                                 txtExpression = txtExpression.Replace("[" & f & "]", sValue)
@@ -1173,7 +1183,7 @@ Public Class Math
                                                             sValue = Utilities.Strings.StripNonNumeric(objF.GetValue(CurrentGroup).ToString)
                                                         End If
 
-                                                        If NewValue.ToString = String.Empty Then
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                             NewValue = "0"
 
                                                         End If
@@ -1182,20 +1192,20 @@ Public Class Math
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(10, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(12, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Then
-                                                        sValue = "#" & objF.GetValue(CurrentGroup).ToString() & "#"
-                                                        If NewValue.ToString = String.Empty Then
+                                                        sValue = "#" & objF.GetValue(CurrentGroup).ToString().Replace("#", String.Empty) & "#"
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                             NewValue = "#12:00:00 PM#"
                                                         End If
                                                         NewValue = "#" & NewValue.ToString & "#"
                                                     Else
                                                         sValue = ToVBStringLiteral(objF.GetValue(CurrentGroup).ToString())
-                                                        NewValue = ToVBStringLiteral(NewValue.ToString)
+                                                        NewValue = ToVBStringLiteral(Convert.ToString(NewValue))
                                                     End If
 
                                                 Else
                                                     Select Case objF.ACTFieldType
                                                         Case CType(7, FieldDataType), CType(8, FieldDataType), CType(9, FieldDataType)
-                                                            If NewValue.ToString = String.Empty Then
+                                                            If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                                 NewValue = "0"
                                                             End If
                                                             NewValue = Utilities.Strings.StripNonNumeric(NewValue.ToString)
@@ -1204,9 +1214,9 @@ Public Class Math
                                                         Case Else
                                                             sValue = ControlChars.Quote & ControlChars.Quote
                                                             If NewValue = Nothing Then
-                                                                NewValue = ControlChars.Quote & ControlChars.Quote
+                                                                NewValue = String.Empty
                                                             End If
-                                                            NewValue = NewValue.ToString
+                                                            NewValue = ToVBStringLiteral(NewValue.ToString)
                                                     End Select
 
                                                 End If
@@ -1215,7 +1225,7 @@ Public Class Math
                                                     sValue = "0"
                                                 End If
 
-                                                If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                                If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                     NewValue = "0"
                                                 End If
 
@@ -1223,7 +1233,7 @@ Public Class Math
                                                 isTxtExpressionGood = False
                                             End If
 
-                                            If f.ToUpper = FieldName.ToUpper Or f.ToUpper = "TBL_GROUP." & FieldName.ToUpper Then
+                                            If FieldName.ToUpper = sFieldName Or FieldName.ToUpper = sAliasName Or FieldName.ToUpper = sDisplayName Then
                                                 txtExpression = txtExpression.Replace("[" & f & "]", NewValue.ToString)
                                             Else
                                                 txtExpression = txtExpression.Replace("[" & f & "]", sValue)
@@ -1373,7 +1383,7 @@ Public Class Math
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(10, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(12, FieldDataType) _
                                                     Or objResultsFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Then
-                                                        sValue = "#" & objF.GetValue(CurrentOpportunity).ToString() & "#"
+                                                        sValue = "#" & objF.GetValue(CurrentOpportunity).ToString().Replace("#", String.Empty) & "#"
                                                         If sValue.ToString = "##" Then
                                                             sValue = "#12:00:00 PM#"
                                                         End If
@@ -1404,6 +1414,8 @@ Public Class Math
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
 
                                         ElseIf table.ToUpper = ACTData.GetTableName(ACTData.ACTTableName.Company) Or table.ToString.StartsWith("CUST_COMPANYTABLE") Then
+                                            isTxtExpressionGood = False
+                                            txtExpression = txtExpression.Replace("[" & f & "]", sValue)
                                             Continue Do
                                         Else
                                             isTxtExpressionGood = False
@@ -1611,12 +1623,12 @@ Public Class Math
                             Dim objValue As Integer = 0
                             If objResults.GetType().ToString = "System.String" Then
                                 objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Integer" Then
+                            ElseIf objResults.GetType().ToString = "System.Int32" Then
                                 objValue = CType(objResults, Integer)
                             Else
-                                objValue = Convert.ToInt32(objResults.ToString)
+                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             End If
-                            If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentContact)) = objValue Then
+                            If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentContact)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
                                 ResultsFieldDescriptor.SetValue(CurrentContact, objValue)
@@ -1804,12 +1816,12 @@ Public Class Math
                             Dim objValue As Integer = 0
                             If objResults.GetType().ToString = "System.String" Then
                                 objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Integer" Then
+                            ElseIf objResults.GetType().ToString = "System.Int32" Then
                                 objValue = CType(objResults, Integer)
                             Else
-                                objValue = Convert.ToInt32(objResults.ToString)
+                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             End If
-                            If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentCompany)) = objValue Then
+                            If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentCompany)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
                                 ResultsFieldDescriptor.SetValue(CurrentCompany, objValue)
@@ -1999,12 +2011,12 @@ Public Class Math
                             Dim objValue As Integer = 0
                             If objResults.GetType().ToString = "System.String" Then
                                 objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Integer" Then
+                            ElseIf objResults.GetType().ToString = "System.Int32" Then
                                 objValue = CType(objResults, Integer)
                             Else
-                                objValue = Convert.ToInt32(objResults.ToString)
+                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             End If
-                            If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentGroup)) = objValue Then
+                            If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentGroup)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
                                 ResultsFieldDescriptor.SetValue(CurrentGroup, objValue)
@@ -2205,12 +2217,12 @@ Public Class Math
                             Dim objValue As Integer = 0
                             If objResults.GetType().ToString = "System.String" Then
                                 objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Integer" Then
+                            ElseIf objResults.GetType().ToString = "System.Int32" Then
                                 objValue = CType(objResults, Integer)
                             Else
-                                objValue = Convert.ToInt32(objResults.ToString)
+                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             End If
-                            If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) = objValue Then
+                            If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
                                 ResultsFieldDescriptor.SetValue(CurrentOpportunity, objValue)

@@ -10,10 +10,10 @@ Public Class Math
 
     ''' <summary>
     ''' Runs when a contact record is shown. Rows are taken in ascending OrderID order, and only
-    ''' rows with both ActiveFormOpen and Active true are considered. Every path through the
-    ''' evaluation step returns, so only the first such row that is not overridden is evaluated. If
-    ''' that row's evaluation throws, a message box is shown and the loop moves on to the next row.
-    ''' Returns the evaluated result when bError stayed True, otherwise Nothing.
+    ''' rows with both ActiveFormOpen and Active true are considered. Each such row that is not
+    ''' overridden is evaluated in turn. If a row's evaluation throws, a message box is shown and the
+    ''' loop moves on to the next row. Returns the last result evaluated while bError stayed True,
+    ''' otherwise Nothing.
     ''' </summary>
     Public Shared Function CalculateOnNavigation(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal oDSMathFunctions As DataSet, ByVal CurrentContact As Contacts.Contact) As Object
         Try
@@ -194,23 +194,20 @@ Public Class Math
                             ' NewValue.
                             objResults = GetResults(HostApplication, HostFramework, row, sWork, Nothing)
                             ' The write needs every token resolved and a non-null result. The
-                            ' result is returned while bError is True even when UpdateContact
+                            ' result is kept while bError is True even when UpdateContact
                             ' declined to store it, for example for a Calculated field.
                             If bError = True Then
                                 If Not objResults Is Nothing Then UpdateContact(HostApplication, HostFramework, CurrentContact, OverRideField, row, objResults, bError)
                             Else
-                                Return Nothing
+                                Continue For
                             End If
                             If bError = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             End If
-
-                            Return Nothing
 
                         Catch ex As Exception
                             ' Evaluation and write-back errors are shown to the user, and the loop
-                            ' carries on with the next row. Later rows are therefore evaluated
-                            ' only when an earlier one fails at this step.
+                            ' carries on with the next row.
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
                     End If
@@ -367,12 +364,11 @@ Public Class Math
                                 ' The write needs every token resolved and a non-null result.
                                 If Not objResults Is Nothing Then UpdateCompany(HostApplication, HostFramework, CurrentCompany, OverRideField, row, objResults, bError)
                             Else
-                                Return Nothing
+                                Continue For
                             End If
                             If bError = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             End If
-                            Return Nothing
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -526,12 +522,11 @@ Public Class Math
                                 ' The write needs every token resolved and a non-null result.
                                 If Not objResults Is Nothing Then UpdateGroup(HostApplication, HostFramework, CurrentGroup, OverRideField, row, objResults, bError)
                             Else
-                                Return Nothing
+                                Continue For
                             End If
                             If bError = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             End If
-                            Return Nothing
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -684,12 +679,11 @@ Public Class Math
                                 ' The write needs every token resolved and a non-null result.
                                 If Not objResults Is Nothing Then UpdateOpportunity(HostApplication, HostFramework, CurrentOpportunity, OverRideField, row, objResults, bError)
                             Else
-                                Return Nothing
+                                Continue For
                             End If
                             If bError = True Then
-                                Return objResults
+                                CalculateOnNavigation = objResults
                             End If
-                            Return Nothing
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -883,7 +877,7 @@ Public Class Math
                                             If sNewValue = Nothing Or sNewValue = String.Empty Then
                                                 sNewValue = "0"
                                             End If
-                                            If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                            If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                 NewValue = "0"
                                             End If
                                         Else
@@ -894,7 +888,8 @@ Public Class Math
                                         sWork = sWork.Replace("[" & ofname & "]", sNewValue)
                                     Else
                                         If TName.ToUpper = Classes.ACTData.GetTableName(Classes.ACTData.ACTTableName.Company) Or TName.ToString.StartsWith("CUST_COMPANYTABLE") Then
-
+                                            bError = False
+                                            sWork = sWork.Replace("[" & ofname & "]", sNewValue)
                                         Else
                                             ' A token from any table other than contact or company
                                             ' is blanked and stops the write.
@@ -1039,14 +1034,14 @@ Public Class Math
                                                     Else
                                                         sNewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(fieldDescriptor.GetValue(CurrentCompany).ToString)
                                                     End If
-                                                    If NewValue.ToString = String.Empty Then NewValue = "0"
+                                                    If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = "0"
                                                     NewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(NewValue.ToString)
                                                 ElseIf ResultsField.ACTFieldType = FieldDataType.Date Or
                                                         ResultsField.ACTFieldType = FieldDataType.DateTime Or
                                                          ResultsField.ACTFieldType = FieldDataType.Time Or
                                                          ResultsField.ACTFieldType = FieldDataType.TimeInterval Then
                                                     sNewValue = VbDateLiteral(fieldDescriptor.GetValue(CurrentCompany).ToString)
-                                                    If NewValue.ToString = String.Empty Then NewValue = Chr(35) & "12:00:00 PM" & Chr(35)
+                                                    If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = Chr(35) & "12:00:00 PM" & Chr(35)
                                                     ' VbDateLiteral strips "#" first, so a default that
                                                     ' is already delimited stays "#12:00:00 PM#".
                                                     NewValue = VbDateLiteral(NewValue.ToString)
@@ -1054,14 +1049,14 @@ Public Class Math
                                                     sNewValue = VbStringLiteral(fieldDescriptor.GetValue(CurrentCompany).ToString)
                                                     ' For text result fields both values become quoted
                                                     ' literals, with inner quote marks doubled.
-                                                    NewValue = VbStringLiteral(NewValue.ToString)
+                                                    NewValue = VbStringLiteral(Convert.ToString(NewValue))
                                                 End If
                                             Else
                                                 Select Case fieldDescriptor.ACTFieldType
                                                     Case FieldDataType.Date, FieldDataType.DateTime, FieldDataType.Time, FieldDataType.TimeInterval
                                                         sNewValue = Chr(35) & "12:00:00 PM" & Chr(35)
                                                     Case FieldDataType.Decimal2, FieldDataType.Double2, FieldDataType.Integer2
-                                                        If NewValue.ToString = String.Empty Then NewValue = "0"
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = "0"
                                                         NewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(NewValue.ToString)
                                                     Case Else
                                                         sNewValue = """"""
@@ -1072,7 +1067,7 @@ Public Class Math
                                             If sNewValue = Nothing Or sNewValue = String.Empty Then
                                                 sNewValue = "0"
                                             End If
-                                            If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                            If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                 NewValue = "0"
                                             End If
                                         Else
@@ -1080,9 +1075,8 @@ Public Class Math
                                         End If
 
 
-                                        ' At this point FieldName holds the token's own field, not
-                                        ' the changed one. The comparison is made in upper case.
-                                        If ofname.ToUpper = FieldName.ToUpper Or ofname.ToUpper = "TBL_COMPANY." & FieldName.ToUpper Then
+                                        ' The token takes the changed value when its field is the changed field.
+                                        If FieldName.ToUpper = ColumnName Or FieldName.ToUpper = [Alias] Or FieldName.ToUpper = DisplayName Then
                                             sWork = sWork.Replace("[" & ofname & "]", NewValue.ToString)
                                         Else
                                             sWork = sWork.Replace("[" & ofname & "]", sNewValue)
@@ -1223,25 +1217,25 @@ Public Class Math
                                                     Else
                                                         sNewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(fieldDescriptor.GetValue(CurrentGroup).ToString)
                                                     End If
-                                                    If NewValue.ToString = String.Empty Then NewValue = "0"
+                                                    If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = "0"
                                                     NewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(NewValue.ToString)
                                                 ElseIf ResultsField.ACTFieldType = FieldDataType.Date Or
                                                         ResultsField.ACTFieldType = FieldDataType.DateTime Or
                                                          ResultsField.ACTFieldType = FieldDataType.Time Or
                                                          ResultsField.ACTFieldType = FieldDataType.TimeInterval Then
                                                     sNewValue = VbDateLiteral(fieldDescriptor.GetValue(CurrentGroup).ToString)
-                                                    If NewValue.ToString = String.Empty Then NewValue = Chr(35) & "12:00:00 PM" & Chr(35)
+                                                    If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = Chr(35) & "12:00:00 PM" & Chr(35)
                                                     NewValue = VbDateLiteral(NewValue.ToString)
                                                 Else
                                                     sNewValue = VbStringLiteral(fieldDescriptor.GetValue(CurrentGroup).ToString)
-                                                    NewValue = VbStringLiteral(NewValue.ToString)
+                                                    NewValue = VbStringLiteral(Convert.ToString(NewValue))
                                                 End If
                                             Else
                                                 Select Case fieldDescriptor.ACTFieldType
                                                     Case FieldDataType.Date, FieldDataType.DateTime, FieldDataType.Time, FieldDataType.TimeInterval
                                                         sNewValue = Chr(35) & "12:00:00 PM" & Chr(35)
                                                     Case FieldDataType.Decimal2, FieldDataType.Double2, FieldDataType.Integer2
-                                                        If NewValue.ToString = String.Empty Then NewValue = "0"
+                                                        If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then NewValue = "0"
                                                         NewValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(NewValue.ToString)
                                                     Case Else
                                                         sNewValue = """"""
@@ -1252,7 +1246,7 @@ Public Class Math
                                             If sNewValue = Nothing Or sNewValue = String.Empty Then
                                                 sNewValue = "0"
                                             End If
-                                            If NewValue Is Nothing Or NewValue.ToString = String.Empty Then
+                                            If NewValue Is Nothing OrElse NewValue.ToString = String.Empty Then
                                                 NewValue = "0"
                                             End If
                                         Else
@@ -1260,9 +1254,8 @@ Public Class Math
                                         End If
 
 
-                                        ' At this point FieldName holds the token's own field, not
-                                        ' the changed one.
-                                        If ofname.ToUpper = FieldName.ToUpper Or ofname.ToUpper = "TBL_GROUP." & FieldName.ToUpper Then
+                                        ' The token takes the changed value when its field is the changed field.
+                                        If FieldName.ToUpper = ColumnName Or FieldName.ToUpper = [Alias] Or FieldName.ToUpper = DisplayName Then
                                             sWork = sWork.Replace("[" & ofname & "]", NewValue.ToString)
                                         Else
                                             sWork = sWork.Replace("[" & ofname & "]", sNewValue)
@@ -1443,7 +1436,8 @@ Public Class Math
                                         sWork = sWork.Replace("[" & ofname & "]", sNewValue)
                                     Else
                                         If TName.ToUpper = Classes.ACTData.GetTableName(Classes.ACTData.ACTTableName.Company) Or TName.ToString.StartsWith("CUST_COMPANYTABLE") Then
-
+                                            bError = False
+                                            sWork = sWork.Replace("[" & ofname & "]", sNewValue)
                                         Else
                                             bError = False
                                             sWork = sWork.Replace("[" & ofname & "]", sNewValue)
@@ -1657,14 +1651,14 @@ Public Class Math
                             ' String results go through Decimal and Math.Round, which rounds
                             ' halves to the even neighbour: "2.5" stores 2 and "3.5" stores 4.
                             newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Integer" Then
+                        ElseIf objResults.GetType().ToString = "System.Int32" Then
                             newVal = CType(objResults, Int32)
                         Else
-                            newVal = Convert.ToInt32(objResults.ToString)
+                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         End If
                         ' A null stored value converts to 0, so a result of 0 over an empty field
                         ' is not written.
-                        If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentContact)) <> newVal Then
+                        If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentContact)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentContact, newVal)
                         End If
                     Else
@@ -1843,12 +1837,12 @@ Public Class Math
                         Dim newVal As Int32 = Nothing
                         If objResults.GetType().ToString = "System.String" Then
                             newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Integer" Then
+                        ElseIf objResults.GetType().ToString = "System.Int32" Then
                             newVal = CType(objResults, Int32)
                         Else
-                            newVal = Convert.ToInt32(objResults.ToString)
+                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         End If
-                        If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentCompany)) <> newVal Then
+                        If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentCompany)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentCompany, newVal)
                         End If
                     Else
@@ -2017,12 +2011,12 @@ Public Class Math
                         Dim newVal As Int32 = Nothing
                         If objResults.GetType().ToString = "System.String" Then
                             newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Integer" Then
+                        ElseIf objResults.GetType().ToString = "System.Int32" Then
                             newVal = CType(objResults, Int32)
                         Else
-                            newVal = Convert.ToInt32(objResults.ToString)
+                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         End If
-                        If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentGroup)) <> newVal Then
+                        If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentGroup)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentGroup, newVal)
                         End If
                     Else
@@ -2210,12 +2204,12 @@ Public Class Math
                         Dim newVal As Int32 = Nothing
                         If objResults.GetType().ToString = "System.String" Then
                             newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Integer" Then
+                        ElseIf objResults.GetType().ToString = "System.Int32" Then
                             newVal = CType(objResults, Int32)
                         Else
-                            newVal = Convert.ToInt32(objResults.ToString)
+                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         End If
-                        If Convert.ToInt16(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) <> newVal Then
+                        If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentOpportunity, newVal)
                         End If
                     Else
