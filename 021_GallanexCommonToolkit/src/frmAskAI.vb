@@ -36,6 +36,7 @@ Public Class frmAskAI
             ' Set the opacity to complete transparent
             ' so we cannot see it, but it is active on the desktop
             Me.Opacity = 0
+            Me.StartPosition = FormStartPosition.Manual
             Me.Bounds = ownerForm.Bounds
 
             AddHandler Me.DragEnter, AddressOf Overlay_DragEnter
@@ -52,7 +53,7 @@ Public Class frmAskAI
         End Sub
 
         Private Sub Overlay_DragDrop(sender As Object, e As DragEventArgs)
-            Dim ctrl As Control = DirectCast(e.Data.GetData(GetType(Control)), Control)
+            Dim ctrl As Control = GetDroppedControl(e.Data)
             ' e.X and e.Y are screen coordinates. The raised point is relative to the overlay, so
             ' a handler must go back through the overlay's PointToScreen.
             Dim location As Point = Me.PointToClient(New Point(e.X, e.Y))
@@ -60,6 +61,14 @@ Public Class frmAskAI
             RaiseEvent ControlDropped(ctrl, location)
             Me.Close()
         End Sub
+
+        Private Function GetDroppedControl(data As IDataObject) As Control
+            For Each fmt As String In data.GetFormats()
+                Dim found As Control = TryCast(data.GetData(fmt), Control)
+                If found IsNot Nothing Then Return found
+            Next
+            Return Nothing
+        End Function
 
         Private Function CreateCursorFromControl(ctrl As Control) As Cursor
             Dim bmp As New Bitmap(ctrl.Width, ctrl.Height)
@@ -100,11 +109,13 @@ Public Class frmAskAI
 
             ' The cursor must exist before DoDragDrop starts, because GiveFeedback fires during
             ' the drag and assigns dragCursor.
+            If dragCursor IsNot Nothing Then dragCursor.Dispose()
             dragCursor = CreateCursorFromControl(btnToDrag)
             overlay.Show(actForm)
 
             ' DoDragDrop blocks until the button is dropped or the drag is cancelled.
             btnToDrag.DoDragDrop(btnToDrag, DragDropEffects.Move)
+            If overlay IsNot Nothing AndAlso Not overlay.IsDisposed Then overlay.Close()
         End If
     End Sub
 
@@ -145,6 +156,7 @@ Public Class frmAskAI
         Dim bmp As New Bitmap(ctrl.Width, ctrl.Height)
         ctrl.DrawToBitmap(bmp, New Rectangle(Point.Empty, ctrl.Size))
         Dim hCursor As IntPtr = bmp.GetHicon()
+        bmp.Dispose()
         Return New Cursor(hCursor)
     End Function
 
@@ -159,7 +171,7 @@ Public Class frmAskAI
             Dim actForm As Form = GetActActiveForm()
             If actForm IsNot Nothing Then
                 ' This overlay is created before the dialog is shown and stays up until Closing
-                ' hides it.
+                ' closes it.
                 overlayAct = New DragDropOverlayFormAct(actForm)
                 overlayAct.Show(actForm)
             End If
@@ -174,6 +186,7 @@ Public Class frmAskAI
             ' overlayAct is Nothing when no contact window was found in New. The Try absorbs that
             ' case.
             overlayAct.Visible = False
+            overlayAct.Close()
             overlayAct = Nothing
         Catch ex As Exception
         End Try
@@ -207,6 +220,7 @@ Public Class frmAskAI
             Me.AllowDrop = True
             Me.BackColor = Color.Gray
             Me.Opacity = 0.2 ' light dim only
+            Me.StartPosition = FormStartPosition.Manual
 
             ' compute screen location of client's (0,0)
             Dim topLeft As Point = GetActClientOriginSafe(ownerForm)
@@ -272,6 +286,7 @@ Public Class frmAskAI
                 btnToDrag.Width = wzd.uiBtnDesign.Width
                 btnToDrag.Height = wzd.uiBtnDesign.Height
             End If
+            wzd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "WzdButtonText")
         End Try
