@@ -158,12 +158,13 @@ Public Class frmBuildSQL
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOpenConnectForm.Click
 
-        Dim connectForm As MSSQLConnectionForm = New MSSQLConnectionForm
-        If connectForm.ShowDialog() = DialogResult.OK Then
-            ConnectionString = connectForm.ConnectionString
-            txtConnectionString.Text = ConnectionString
+        Using connectForm As MSSQLConnectionForm = New MSSQLConnectionForm
+            If connectForm.ShowDialog() = DialogResult.OK Then
+                ConnectionString = connectForm.ConnectionString
+                txtConnectionString.Text = ConnectionString
 
-        End If
+            End If
+        End Using
 
     End Sub
 
@@ -247,13 +248,13 @@ Public Class frmBuildSQL
             Conn = New System.Data.OleDb.OleDbConnection(ConnectionString)
 
             ' Brackets become double quotes, so [Contact Name] reaches OLE DB as "Contact Name";
-            ' brackets inside string literals are replaced too.
-            SQLString = SQLString.Replace("[", Chr(34)).Replace("]", Chr(34))
+            ' brackets inside single-quoted string literals are kept.
+            SQLString = QuoteBracketIdentifiers(SQLString)
 
 
-            ' The command runs on HostFramework.CurrentACTOLEDB2; the adapter opens and closes
+            ' The command runs on the given connection string; the adapter opens and closes
             ' that connection during Fill.
-            Dim cmd As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand(SQLString, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
+            Dim cmd As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand(SQLString, Conn)
             ' Ten minutes, during which the UI thread is blocked.
             cmd.CommandTimeout = 600
             Using dadap As System.Data.OleDb.OleDbDataAdapter = New System.Data.OleDb.OleDbDataAdapter(cmd)
@@ -272,6 +273,21 @@ Public Class frmBuildSQL
 
         End Try
 
+    End Function
+    Private Function QuoteBracketIdentifiers(ByVal SQLString As String) As String
+        Dim sb As System.Text.StringBuilder = New System.Text.StringBuilder(SQLString.Length)
+        Dim inLiteral As Boolean = False
+        For Each c As Char In SQLString
+            If c = "'"c Then
+                inLiteral = Not inLiteral
+                sb.Append(c)
+            ElseIf (Not inLiteral) AndAlso (c = "["c OrElse c = "]"c) Then
+                sb.Append(Chr(34))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
     End Function
     Private Function GetDataSQLExternal(ByVal ConnectionString As String, ByVal SQLString As String, ByVal TableName As String) As DataTable
 
