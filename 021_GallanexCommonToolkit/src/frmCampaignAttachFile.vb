@@ -57,13 +57,14 @@ Partial Public Class frmCampaignAttachFile
 
     Private Sub btnInsertAttachment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertAttachment.Click
         Try
-            Dim wzdSelectFld As New wzdSelectField(HostApplication, HostFramework, ACTData.ACTTableName.ACTContactsTable)
-            Dim wzdReslt As System.Windows.Forms.DialogResult = wzdSelectFld.ShowDialog(HostApplication)
-            If wzdReslt = Windows.Forms.DialogResult.OK Then
-                ' A space goes in only when text already exists: "Invoice" becomes "Invoice
-                ' <<Name>>", empty becomes "<<Name>>".
-                txtEmailAttachmentName.Text = txtEmailAttachmentName.Text + IIf(txtEmailAttachmentName.Text = String.Empty, "", " ") + "<<" + wzdSelectFld.GetFieldName + ">>"
-            End If
+            Using wzdSelectFld As New wzdSelectField(HostApplication, HostFramework, ACTData.ACTTableName.ACTContactsTable)
+                Dim wzdReslt As System.Windows.Forms.DialogResult = wzdSelectFld.ShowDialog(HostApplication)
+                If wzdReslt = Windows.Forms.DialogResult.OK Then
+                    ' A space goes in only when text already exists: "Invoice" becomes "Invoice
+                    ' <<Name>>", empty becomes "<<Name>>".
+                    txtEmailAttachmentName.Text = txtEmailAttachmentName.Text + IIf(txtEmailAttachmentName.Text = String.Empty, "", " ") + "<<" + wzdSelectFld.GetFieldName + ">>"
+                End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show("btnInsertOpp_Click btnInsertAttachment_Click:" & ex.Message)
