@@ -131,7 +131,7 @@ Partial Public Class frmCampaignEditor
 
             pnlAutomtionLeft.Visible = True
             pnlAutomtionLeft.Dock = System.Windows.Forms.DockStyle.Fill
-            pnlCampaignLeft.Visible = True
+            pnlCampaignLeft.Visible = False
             PopluateAutomation()
 
         Else
