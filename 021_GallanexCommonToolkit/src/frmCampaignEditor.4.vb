@@ -104,6 +104,7 @@ Partial Public Class frmCampaignEditor
                     Case Act.Framework.Database.FieldDataType.Date
                         Return dtDate.Value
                     Case Act.Framework.Database.FieldDataType.Time
+                        Return txtText.Text
                     Case Act.Framework.Database.FieldDataType.Number
                         Return NumericEditBox.Value
                     Case Act.Framework.Database.FieldDataType.Currency
@@ -136,6 +137,7 @@ Partial Public Class frmCampaignEditor
                     Case Act.Framework.Database.FieldDataType.Date
                         Return dtDate.Value
                     Case Act.Framework.Database.FieldDataType.Time
+                        Return txtText.Text
                     Case Act.Framework.Database.FieldDataType.Number
                         Return NumericEditBox.Value
                     Case Act.Framework.Database.FieldDataType.Currency
@@ -258,7 +260,7 @@ Partial Public Class frmCampaignEditor
                             tot = ds.Tables(0).Rows.Count
                             PopulateTableFields()
                         Catch ex As Exception
-
+                            LogError.Write(ex, "UpdateTotalCount")
                         End Try
 
                     ElseIf Data.SQL.IsGUID(datarow.Item("Action_Group").ToString) Then
