@@ -134,7 +134,7 @@ Partial Public Class frmCampaignEditor
                         red = Convert.ToInt32(css.GetValue("background-color").Replace("rgb(", "").Replace(")", "").Split(","c)(0))
                         green = Convert.ToInt32(css.GetValue("background-color").Replace("rgb(", "").Replace(")", "").Split(","c)(1))
                         blue = Convert.ToInt32(css.GetValue("background-color").Replace("rgb(", "").Replace(")", "").Split(","c)(2))
-                        f.txtBackgroundColor.Text = "#" & Drawing.Color.FromArgb(red, green, blue).ToArgb().ToString("X6")
+                        f.txtBackgroundColor.Text = "#" & (Drawing.Color.FromArgb(red, green, blue).ToArgb() And &HFFFFFF).ToString("X6")
                     Catch ex As Exception
                         f.txtBackgroundColor.Text = css.GetValue("background-color")
                     End Try
@@ -144,7 +144,7 @@ Partial Public Class frmCampaignEditor
                         red = Convert.ToInt32(css.GetValue("border-color").Replace("rgb(", "").Replace(")", "").Split(","c)(0))
                         green = Convert.ToInt32(css.GetValue("border-color").Replace("rgb(", "").Replace(")", "").Split(","c)(1))
                         blue = Convert.ToInt32(css.GetValue("border-color").Replace("rgb(", "").Replace(")", "").Split(","c)(2))
-                        f.txtBorderColor.Text = "#" & Drawing.Color.FromArgb(red, green, blue).ToArgb().ToString("X6")
+                        f.txtBorderColor.Text = "#" & (Drawing.Color.FromArgb(red, green, blue).ToArgb() And &HFFFFFF).ToString("X6")
                     Catch ex As Exception
                         f.txtBorderColor.Text = css.GetValue("border-color")
                     End Try
