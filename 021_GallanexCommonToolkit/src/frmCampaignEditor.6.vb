@@ -247,6 +247,7 @@ Partial Public Class frmCampaignEditor
                     ' Logging on first checks the name and password against the open database
                     ' before anything is stored or registered.
                     fw.LogOn(Me.HostApplication.PADFileToOpen, sc.UsernameTextBox.Text, sc.PasswordTextBox.Text)
+                    fw.LogOff()
                     user = Security.Encrypt(sc.UsernameTextBox.Text)
                     pw = Security.Encrypt(sc.PasswordTextBox.Text)
 
@@ -300,6 +301,7 @@ Partial Public Class frmCampaignEditor
 
                     Return True
                 Catch ex1 As Exception
+                    LogError.Write(ex1, "OpenTaskScheduleEditor")
                     MessageBox.Show("User name and/or password was not correct.", "ACT!", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 End Try
@@ -499,10 +501,14 @@ Partial Public Class frmCampaignEditor
                 ' Column 2 of the selected query row holds the path of the saved query file.
                 Dim SQL As System.IO.FileStream = _
                     New System.IO.FileStream(Me.GridEX_Queries.GetRow.Cells.Item(2).Text, System.IO.FileMode.Open)
-                Dim Lookups As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(SQL)
-                ' The file is closed once the criteria are loaded and before the modal query
-                ' dialog opens.
-                SQL.Close()
+                Dim Lookups As Act.Framework.Lookups.Criteria()
+                Try
+                    Lookups = Me.HostFramework.Lookups.LoadLookupCriteria(SQL)
+                Finally
+                    ' The file is closed once the criteria are loaded and before the modal query
+                    ' dialog opens.
+                    SQL.Close()
+                End Try
                 Me.HostApplication.UILookupManager.ShowAdvancedQuery(Lookups)
             Else
                 MessageBox.Show("Please select an item from the list.", "Impact", _
