@@ -43,7 +43,7 @@ Public Class frmCampaignFollowUp
     End Sub
 
     Private Sub uiBtnOK_Click(sender As Object, e As EventArgs) Handles uiBtnOK.Click
-        ' On a failed save the dialog stays open and shows no message.
+        ' On a failed save the dialog stays open after showing the error message.
         If (SaveChanges) Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
@@ -51,11 +51,12 @@ Public Class frmCampaignFollowUp
     End Sub
 
     ''' <summary>
-    ''' Any exception in a column write returns False. Columns written before the failing one keep
-    ''' their new values in the row.
+    ''' Any exception in a column write returns False. Columns written before the failing one are
+    ''' restored to their previous values in the row.
     ''' </summary>
     Private Function SaveChanges() As Boolean
         Try
+            Me.Datarow.BeginEdit()
 
             ' Unchecked stores an empty string, not DBNull.
             Me.Datarow("IncomingEmail_Action") = IIf(Me.chkCreateActivity.Checked, "ACTIVITY", "")
@@ -73,8 +74,11 @@ Public Class frmCampaignFollowUp
             Me.Datarow("Activity_AnchorMinutes") = Me.numMinutes.Value
             Me.Datarow("Activity_Regarding") = Me.cboRegarding.Text
             Me.Datarow("Activity_Extended") = Me.chkExtend.Checked
+            Me.Datarow.EndEdit()
 
         Catch ex As Exception
+            Me.Datarow.CancelEdit()
+            Windows.Forms.MessageBox.Show(Me, ex.Message, Me.Text, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             Return False
         End Try
 
