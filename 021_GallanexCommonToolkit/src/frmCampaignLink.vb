@@ -153,8 +153,8 @@ Public Class frmCampaignLink
 
     Private Sub uibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnWP.Click
 
-        ' OK checks the site again on every click, so an unreachable site blocks closing with OK.
-        If Not WPLink2Site() Then
+        ' In WordPress mode OK checks the site again on every click, so an unreachable site blocks closing with OK.
+        If WordPressLink AndAlso Not WPLink2Site() Then
             ' This is NOT a wordpress site
             MessageBox.Show("Not a valid WordPress site.", "Impact")
             Return
@@ -168,7 +168,7 @@ Public Class frmCampaignLink
         End If
 
         ' The index stays -1 when the sitemap gave no pages.
-        If dddesination.SelectedIndex = -1 Then
+        If WordPressLink AndAlso dddesination.SelectedIndex = -1 Then
             MessageBox.Show("Please enter a valid destination page.", "Impact", MessageBoxButtons.OK)
             Return
         End If
@@ -203,8 +203,9 @@ Public Class frmCampaignLink
             ' This is a fixed temp file name shared with WPPopulatePages, so each download
             ' overwrites the previous one.
             Dim XMLFile As String = Path.GetTempPath & "page-sitemap.xml"
-            Dim WebClient As New WebClient()
-            WebClient.DownloadFile("https://" & wpSiteURL & "/page-sitemap.xml", XMLFile)
+            Using WebClient As New WebClient()
+                WebClient.DownloadFile("https://" & wpSiteURL & "/page-sitemap.xml", XMLFile)
+            End Using
 
             Dim DataSet As New DataSet
             DataSet.ReadXml(XMLFile)
@@ -234,8 +235,9 @@ Public Class frmCampaignLink
 
             ' Download the XML from wordpress
             Dim XMLFile As String = Path.GetTempPath & "page-sitemap.xml"
-            Dim WebClient As New WebClient()
-            WebClient.DownloadFile("https://" & wpSiteURL & "/page-sitemap.xml", XMLFile)
+            Using WebClient As New WebClient()
+                WebClient.DownloadFile("https://" & wpSiteURL & "/page-sitemap.xml", XMLFile)
+            End Using
 
             Dim DataSet As New DataSet
             DataSet.ReadXml(XMLFile)
@@ -293,10 +295,16 @@ Public Class frmCampaignLink
         End If
 
         ' In plain-link mode the text is handed to the shell as entered.
-        System.Diagnostics.Process.Start(txtWordPressSite.Text)
+        Try
+            System.Diagnostics.Process.Start(txtWordPressSite.Text)
+        Catch ex As Exception
+            MessageBox.Show("Unable to open the web page.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub btnWPRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWPRefresh.Click
-        WPPopulatePages()
+        If Not WPPopulatePages() Then
+            MessageBox.Show("Unable to load the pages from the WordPress site.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
     End Sub
 End Class
