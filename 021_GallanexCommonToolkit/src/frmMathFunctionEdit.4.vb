@@ -102,14 +102,14 @@ Partial Public Class frmMathFunctionEdit
             Dim font As Font = If(e.Node.NodeFont, e.Node.TreeView.Font)
 
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
-            e.Graphics.FillRectangle(New SolidBrush(Color.Orange), e.Bounds)
+            e.Graphics.FillRectangle(Brushes.Orange, e.Bounds)
             TextRenderer.DrawText(e.Graphics, e.Node.Text, font, e.Bounds, SystemColors.HighlightText)
         Else
             Dim font As Font = If(e.Node.NodeFont, e.Node.TreeView.Font)
 
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
-            e.Graphics.FillRectangle(New SolidBrush(Color.White), e.Bounds)
-            TextRenderer.DrawText(e.Graphics, e.Node.Text, font, e.Bounds, SystemColors.HighlightText)
+            e.Graphics.FillRectangle(Brushes.White, e.Bounds)
+            TextRenderer.DrawText(e.Graphics, e.Node.Text, font, e.Bounds, e.Node.TreeView.ForeColor)
         End If
 
     End Sub
