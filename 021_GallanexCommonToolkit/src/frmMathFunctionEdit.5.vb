@@ -16,6 +16,7 @@ Partial Public Class frmMathFunctionEdit
         ' Stays off until TreeView2_AfterSelect sees a leaf picked, so the old selection can't be
         ' added after the list changes.
         btnAddScript.Enabled = False
+        bbadd2.Enabled = False
 
         ' The keys "Aggregate" and "Control" are mixed case, unlike the upper-case keys around
         ' them. TreeView1 node names must match these strings as written.
@@ -198,15 +199,17 @@ Partial Public Class frmMathFunctionEdit
         TreeView2.Nodes.Add("FUNCTION:MATH:" & Code, "If a field is empy")
 
         Code = Nothing
-        Code += "String A = ""FieldToCheck"" ;" & vbCrLf
+        Code += "Int32 A = 4;" & vbCrLf
+        Code += "Int32 Low = 3;" & vbCrLf
+        Code += "Int32 High = 5;" & vbCrLf
         Code += "" & vbCrLf
-        Code += "if ( String.IsNullOrEmpty(A) )" & vbCrLf
+        Code += "if (A >= Low && A <= High)" & vbCrLf
         Code += "{" & vbCrLf
-        Code += "  Console.WriteLine("" Field is empty"");" & vbCrLf
+        Code += "  Console.WriteLine(""A is between Low and High"");" & vbCrLf
         Code += "}" & vbCrLf
         Code += "else " & vbCrLf
         Code += "{" & vbCrLf
-        Code += "  Console.WriteLine(""Field Has text"");" & vbCrLf
+        Code += "  Console.WriteLine(""A is outside Low and High"");" & vbCrLf
         Code += "}" & vbCrLf
         TreeView2.Nodes.Add("FUNCTION:MATH:" & Code, "If a value is between")
 
@@ -287,16 +290,16 @@ Partial Public Class frmMathFunctionEdit
         ' In GETSET keys the group is the table name, and the same name is repeated as the first
         ' argument of GetValue or SetValue.
         TreeView2.Nodes.Add("GETSET:Contact:GetValue(""Contact"",<FieldLabel>)", "Contact GET Value <FieldName>")
-        TreeView2.Nodes.Add("GETSET:Contact:SetValue(""Contact""),<FieldLabel>, <Value>)", "Contact SET Value <FieldName> <Value>")
+        TreeView2.Nodes.Add("GETSET:Contact:SetValue(""Contact"",<FieldLabel>, <Value>)", "Contact SET Value <FieldName> <Value>")
 
         TreeView2.Nodes.Add("GETSET:Company:GetValue(""Company"",<FieldLabel>)", "Company GET Value <FieldName>")
-        TreeView2.Nodes.Add("GETSET:Company:SetValue(""Company""),<FieldLabel>, <Value>)", "Company SET Value <FieldName> <Value>")
+        TreeView2.Nodes.Add("GETSET:Company:SetValue(""Company"",<FieldLabel>, <Value>)", "Company SET Value <FieldName> <Value>")
 
         TreeView2.Nodes.Add("GETSET:Group:GetValue(""Group"",<FieldLabel>)", "Group GET Value <FieldName>")
-        TreeView2.Nodes.Add("GETSET:Group:SetValue(""Group""),<FieldLabel>, <Value>)", "Group SET Value <FieldName> <Value>")
+        TreeView2.Nodes.Add("GETSET:Group:SetValue(""Group"",<FieldLabel>, <Value>)", "Group SET Value <FieldName> <Value>")
 
         TreeView2.Nodes.Add("GETSET:Opportunity:GetValue(""Opportunity"",<FieldLabel>)", "Opportunity GET Value <FieldName>")
-        TreeView2.Nodes.Add("GETSET:Opportunity:SetValue(""Opportunity""),<FieldLabel>, <Value>)", "Opportunity SET Value <FieldName> <Value>")
+        TreeView2.Nodes.Add("GETSET:Opportunity:SetValue(""Opportunity"",<FieldLabel>, <Value>)", "Opportunity SET Value <FieldName> <Value>")
 
         ' AvailViewsDataTable must be set whenever ShowCustomTables is True, or the loop throws.
         ' Only rows flagged ViewIsCustomTable are added.
@@ -309,7 +312,7 @@ Partial Public Class frmMathFunctionEdit
                     ' stay distinct. E.g. a view "Projects" gives
                     ' GETSET:TBL_CUSTOM-Projects:GetValue("Projects",<FieldLabel>).
                     TreeView2.Nodes.Add("GETSET:TBL_CUSTOM-" & row.ViewName & ":GetValue(""" & row.ViewName & """,<FieldLabel>)", row.ViewName & " GET Value <FieldName>")
-                    TreeView2.Nodes.Add("GETSET:TBL_CUSTOM-" & row.ViewName & ":SetValue(""" & row.ViewName & """),<FieldLabel>, <Value>)", row.ViewName & " SET Value <FieldName> <Value>")
+                    TreeView2.Nodes.Add("GETSET:TBL_CUSTOM-" & row.ViewName & ":SetValue(""" & row.ViewName & """,<FieldLabel>, <Value>)", row.ViewName & " SET Value <FieldName> <Value>")
                     count += 1
                 End If
             Next
