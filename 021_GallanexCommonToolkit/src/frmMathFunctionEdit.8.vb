@@ -253,8 +253,8 @@ Partial Public Class frmMathFunctionEdit
         ' the restore branch reads previewOrigScript back.
         previewOrigScript = RichEditScript.Text
         Dim result As String = GetScriptMerged()
-        ' GetScriptMerged returns Nothing on failure, and in VB Nothing = String.Empty is True, so
-        ' this message also covers an exception during the merge.
+        ' An exception during the merge is passed on to the Catch below, which shows its message;
+        ' in VB Nothing = String.Empty is True, so this message also covers a Nothing result.
         If result = String.Empty Then
           MessageBox.Show("One of the fields ( in brackets [] ) was not found in the ACT tables.", "Test", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -273,7 +273,7 @@ Partial Public Class frmMathFunctionEdit
 
 
   ''' <summary>
-  ''' Merges the current record's data into the script pane text. Returns Nothing on any exception.
+  ''' Merges the current record's data into the script pane text. Any exception is passed to the caller.
   ''' </summary>
   Private Function GetScriptMerged() As String
     Try
@@ -304,15 +304,15 @@ Partial Public Class frmMathFunctionEdit
       End If
       Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
       Dim sTempWhere As String
-      Select Case Entityname
-        Case "CONTACT "
-          ent = ACTData.ACTTableName.Contact
-        Case "COMPANY "
-          ent = ACTData.ACTTableName.Company
-        Case "GROUP "
-          ent = ACTData.ACTTableName.Group
-        Case "OPPORTUNITY "
-          ent = ACTData.ACTTableName.Opportunity
+      Select Case Entityname.ToUpper()
+        Case "CONTACT"
+          ent = ACTData.ACTTableName.TBL_CONTACT
+        Case "COMPANY"
+          ent = ACTData.ACTTableName.TBL_COMPANY
+        Case "GROUP"
+          ent = ACTData.ACTTableName.TBL_GROUP
+        Case "OPPORTUNITY"
+          ent = ACTData.ACTTableName.TBL_OPPORTUNITY
         Case "TOOLKITEXTENDED_ACTV"
           ent = ACTData.ACTTableName.Current 'custom
         Case Else
@@ -325,7 +325,7 @@ Partial Public Class frmMathFunctionEdit
 
       Return sTempWhere
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
@@ -359,15 +359,15 @@ Partial Public Class frmMathFunctionEdit
       End If
       Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
       Dim sTempWhere As String
-      Select Case Entityname
-        Case "CONTACT "
-          ent = ACTData.ACTTableName.Contact
-        Case "COMPANY "
-          ent = ACTData.ACTTableName.Company
-        Case "GROUP "
-          ent = ACTData.ACTTableName.Group
-        Case "OPPORTUNITY "
-          ent = ACTData.ACTTableName.Opportunity
+      Select Case Entityname.ToUpper()
+        Case "CONTACT"
+          ent = ACTData.ACTTableName.TBL_CONTACT
+        Case "COMPANY"
+          ent = ACTData.ACTTableName.TBL_COMPANY
+        Case "GROUP"
+          ent = ACTData.ACTTableName.TBL_GROUP
+        Case "OPPORTUNITY"
+          ent = ACTData.ACTTableName.TBL_OPPORTUNITY
         Case "TOOLKITEXTENDED_ACTV"
           ent = ACTData.ACTTableName.Current 'custom
         Case Else
@@ -380,7 +380,7 @@ Partial Public Class frmMathFunctionEdit
 
       Return sTempWhere
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
