@@ -464,11 +464,12 @@ Partial Public Class frmMathFunctionEdit
       ' A missing assembly or file gets the error dialog, and confirming it switches the formula
       ' language to C#.
       If (ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file")) Then
-        Dim errorform As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
-        errorform.TopMost = True
-        If (errorform.ShowDialog(HostApplication) = DialogResult.OK) Then
-          Preferences.SetValue("MathFormula.Language", "C#")
-        End If
+        Using errorform As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
+          errorform.TopMost = True
+          If (errorform.ShowDialog(HostApplication) = DialogResult.OK) Then
+            Preferences.SetValue("MathFormula.Language", "C#")
+          End If
+        End Using
       Else
         ' This exact message means the code compiled but was not run, so it is shown as
         ' information, not as an error.

@@ -111,12 +111,13 @@ Public Class frmMathFunctionView
             ' Only these two message prefixes open the error dialog; confirming it with OK resets
             ' the formula language preference to "C#".
             If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-                Dim Ferr As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
-                Ferr.TopMost = True
-                Dim R = Ferr.ShowDialog(HostApplication)
-                If R = Windows.Forms.DialogResult.OK Then
-                    Preferences.SetValue("MathFormula.Language", "C#")
-                End If
+                Using Ferr As New Gallanex.Common.Utilities.frmErrorVB(ex, "uibtnTest_Click")
+                    Ferr.TopMost = True
+                    Dim R = Ferr.ShowDialog(HostApplication)
+                    If R = Windows.Forms.DialogResult.OK Then
+                        Preferences.SetValue("MathFormula.Language", "C#")
+                    End If
+                End Using
             Else
                 If ex.InnerException IsNot Nothing Then
                     ' The inner message is shown first because it usually names the actual
