@@ -425,7 +425,7 @@ Public Class frmMathWizard
         If RadioButton1.Checked Then
             FormulaType = 1
         ElseIf RadioButton2.Checked Then
-            FormulaType = 2
+            FormulaType = 1
         ElseIf RadioButton3.Checked Then
             FormulaType = 3
         End If
