@@ -33,6 +33,7 @@ Public Class frmTabOrder
     Private Sub uiBtnMoveUp_Click(sender As Object, e As EventArgs) Handles uiBtnMoveUp.Click
         Try
             Dim iIndex As Integer = lbVisible.SelectedIndex
+            If iIndex <= 0 Then Return
             Dim selectedItem As ObjectNamed = lbVisible.SelectedItem
             mVisibleFields.Remove(selectedItem)
             mVisibleFields.Insert(iIndex - 1, selectedItem)
@@ -48,6 +49,7 @@ Public Class frmTabOrder
     Private Sub uiBtnMoveDown_Click(sender As Object, e As EventArgs) Handles uiBtnMoveDown.Click
         Try
             Dim iIndex As Integer = lbVisible.SelectedIndex
+            If iIndex >= mVisibleFields.Count - 1 Then Return
             Dim selectedItem As ObjectNamed = lbVisible.SelectedItem
             mVisibleFields.Remove(selectedItem)
             mVisibleFields.Insert(iIndex + 1, selectedItem)
@@ -65,7 +67,7 @@ Public Class frmTabOrder
             If mVisibleFields IsNot Nothing Then
                 lbVisible.DataSource = mVisibleFields
                 lbVisible.DisplayMember = "Text"
-                lbVisible.SortOrder = SortOrder.Ascending
+                lbVisible.SortOrder = SortOrder.None
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsSQL:FillVisibleList")
