@@ -79,7 +79,6 @@ Public Class Computer
             For Each ProcessToKill As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses
                 If (ProcessToKill.ProcessName.ToUpper = sProcess.ToUpper) Then
                     ProcessToKill.Kill()
-                    Exit For
                 End If
             Next
         Catch

@@ -106,9 +106,6 @@ Public Class Computer
             For Each process As System.Diagnostics.Process In MyProcesses
                 If process.ProcessName.ToUpper = sProcess.ToUpper Then
                     process.Kill()
-                    ' Only the first match is killed. Other instances with the same name keep
-                    ' running and make the result True.
-                    Exit For
                 End If
             Next
         Catch

@@ -230,7 +230,7 @@ Public Class Computer
     End Function
 
     ''' <summary>
-    ''' Kills only the first process whose name matches, in any case, without extension. Returns
+    ''' Kills every process whose name matches, in any case, without extension. Returns
     ''' True when a match is still running one second later.
     ''' </summary>
     Public Shared Function KillProcess(sProcess As String) As Boolean
@@ -238,7 +238,6 @@ Public Class Computer
             For Each p As Process In Process.GetProcesses()
                 If p.ProcessName.ToUpper = sProcess.ToUpper Then
                     p.Kill()
-                    Exit For
                 End If
             Next
         Catch

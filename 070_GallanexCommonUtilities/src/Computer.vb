@@ -83,7 +83,6 @@ Public Class Computer
             For Each p As Process In Process.GetProcesses
                 If p.ProcessName.ToUpper() = sProcess.ToUpper() Then
                     p.Kill()
-                    Exit For
                 End If
             Next
         Catch
