@@ -2,7 +2,7 @@ Public Class CreditCards
     Public Shared Function ValidateCCNumber(ByVal sCCNumber As String) As Boolean
         Dim parityOffset, chkSum As Integer, validate As String
         chkSum = 0
-        sCCNumber = sCCNumber.Trim
+        sCCNumber = sCCNumber.Trim.Replace(" ", "").Replace("-", "")
         parityOffset = 2 * (Len(sCCNumber) Mod 2)
         For i = Len(sCCNumber) - 1 To 1 Step -1
             validate = Mid(sCCNumber, i, 1)

@@ -14,7 +14,7 @@ Public Class CreditCards
 
         Total = 0
         ' A Nothing input throws here. An empty string reaches the end and returns False.
-        sCCNumber = sCCNumber.Trim
+        sCCNumber = sCCNumber.Trim.Replace(" ", "").Replace("-", "")
 
 
         'reverse the process to validate

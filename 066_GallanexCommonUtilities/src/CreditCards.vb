@@ -1,15 +1,15 @@
 Public Class CreditCards
 
     ''' <summary>
-    ''' Luhn check; the last character is the check digit. Non-digits are skipped but still count as
-    ''' positions.
+    ''' Luhn check; the last character is the check digit. Spaces and dashes are removed first; other
+    ''' non-digits are skipped but still count as positions.
     ''' </summary>
     Public Shared Function ValidateCCNumber(ByVal sCCNumber As String) As Boolean
         Dim nCheckSum As Integer = 0
         Dim i As Integer
         Dim iFactor As Integer
         Dim nextString As String
-        sCCNumber = sCCNumber.Trim
+        sCCNumber = sCCNumber.Trim.Replace(" ", "").Replace("-", "")
         iFactor = 2 * (Len(sCCNumber) Mod 2)
         For i = Len(sCCNumber) - 1 To 1 Step -1
             nextString = Mid(sCCNumber, i, 1)

@@ -6,7 +6,7 @@ Public Class CreditCards
             lTot As Integer = 0, _
             lWeight As Integer
 
-        sCCNumber = sCCNumber.Trim()
+        sCCNumber = sCCNumber.Trim().Replace(" ", "").Replace("-", "")
 
         ' This function is built to analyze credit card numbers and
         ' determine whether the numbers are usable by the company.
