@@ -52,6 +52,10 @@ Public Class DataSetHelper
                 ' only one is DBNull.Value
             End If
 
+            If A.GetType() IsNot B.GetType() Then
+                Return False
+            End If
+
             Return A = B
         Catch ex As Exception
             Throw ex

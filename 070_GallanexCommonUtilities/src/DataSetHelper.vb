@@ -91,6 +91,10 @@ Public Class DataSetHelper
                 Return False
             End If
 
+            If A.GetType() IsNot B.GetType() Then
+                Return False
+            End If
+
             ' Late-bound equality, so the runtime types of the two values decide how they compare.
             Return (A = B)
         Catch ex As Exception
