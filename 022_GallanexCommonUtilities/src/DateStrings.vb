@@ -53,7 +53,7 @@ Public Shared Function CalculateAge(ByVal DateToCalculate As Date, ByVal AgeInte
             AgeLng = String.Empty
             ' Future dates get a "+" prefix, and every part ends with a space.
             If DateToCalculate > AsOf Then
-                TempSpan = New TimeSpan(DateDiff(DateInterval.Day, AsOf, DateToCalculate), 0, 0, 0)
+                TempSpan = DateToCalculate - AsOf
                 With TempSpan
                     CDay = .Days
                 End With
@@ -71,15 +71,15 @@ Public Shared Function CalculateAge(ByVal DateToCalculate As Date, ByVal AgeInte
                         ' example, 75 days gives 2.5, which shows as "+2m".
                         AgeLng = "+" + Convert.ToInt32(Math.Round(CDay / 30)).ToString + "m "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Month Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
-                        AgeLng = "+" + Convert.ToInt32(Math.Round(CDay / 30)).ToString + "m " + (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
+                        AgeLng = "+" + Convert.ToInt32(Math.Floor(CDay / 30)).ToString + "m " + (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year
                         AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Month
                         AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Round(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Month Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
-                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Round(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m " & (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
+                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Floor(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m " & (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
                     Case Else
-                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Round(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m " & (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
+                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Floor(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m " & (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
                 End Select
 
                 Return AgeLng
@@ -136,7 +136,7 @@ Public Shared Function CalculateAge(ByVal DateToCalculate As Date, ByVal AgeInte
                         Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Month Or DateStrings.AgeInterval.Day
                             ' Whole years are folded into months here, so 1y 2m 3d shows as "14m
                             ' 3d ".
-                            AgeLng = IIf(Cmonth <> 0, CStr(Cmonth + CYear * 12) + "m ", "") + IIf(CDay <> 0, CStr(CDay) + "d ", "")
+                            AgeLng = IIf(Cmonth + CYear * 12 <> 0, CStr(Cmonth + CYear * 12) + "m ", "") + IIf(CDay <> 0, CStr(CDay) + "d ", "")
                         Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year
                             CYear = Math.Abs(DateDiff(DateInterval.Year, AsOf, DateToCalculate))
                             ' When no year boundary is crossed, the result is an empty string.
@@ -146,7 +146,7 @@ Public Shared Function CalculateAge(ByVal DateToCalculate As Date, ByVal AgeInte
                         Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Month Or DateStrings.AgeInterval.Day
                             AgeLng = IIf(CYear <> 0, CStr(CYear) + "y ", "") + IIf(Cmonth <> 0, CStr(Cmonth) + "m ", "") + IIf(CDay <> 0, CStr(CDay) + "d ", "")
                         Case Else
-                            AgeLng = Convert.ToString(Math.Floor(CDay / 365.25)) + "y " + (Convert.ToInt32(Math.Round(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m "
+                            AgeLng = CStr(CYear) + "y " + CStr(Cmonth) + "m "
                     End Select
                 End If
                 Return AgeLng

@@ -80,8 +80,7 @@ Public Class DateStrings
             Dim wdDiff, whDiff As Integer
 
             If DateToCalculate > AsOf Then
-                ' DateDiff counts midnights crossed, not whole 24-hour spans.
-                wdDiff = New TimeSpan(DateDiff(DateInterval.Day, AsOf, DateToCalculate), 0, 0, 0).Days
+                wdDiff = (DateToCalculate - AsOf).Days
                 wdAge = wdDiff
                 ' Hours is the remainder after whole days, so 50 hours gives 2.
                 whDiff = New TimeSpan(DateDiff(DateInterval.Hour, AsOf, DateToCalculate), 0, 0).Hours
@@ -164,7 +163,7 @@ Public Class DateStrings
                             lmAge = Math.Abs(DateDiff(DateInterval.Month, AsOf, DateToCalculate))
                             strAge = lmAge & "m "
                         Case AgeInterval.Month + AgeInterval.Day
-                            strAge = IIf(lmAge <> 0, (lmAge + (lyAge * 12)) & "m ", "") &
+                            strAge = IIf(lmAge + (lyAge * 12) <> 0, (lmAge + (lyAge * 12)) & "m ", "") &
                             IIf(ldaAge <> 0, ldaAge & "d ", "")
                         Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year
                             lyAge = Math.Abs(DateDiff(DateInterval.Year, AsOf, DateToCalculate))
@@ -177,11 +176,9 @@ Public Class DateStrings
                             IIf(lmAge <> 0, lmAge & "m ", "") & _
                             IIf(ldaAge <> 0, ldaAge & "d ", "")
                         Case Else
-                            wyAge = Math.Floor(ldaAge / 365.25)
-                            wmAge = Math.Round(ldaAge / 30) - (Math.Floor(ldaAge / 365.25) * 12)
                             strAge = "" &
-                            Convert.ToString(wyAge) & "y " &
-                            Convert.ToInt32(wmAge).ToString & "m "
+                            Convert.ToString(lyAge) & "y " &
+                            Convert.ToInt32(lmAge).ToString & "m "
                     End Select
                 End If
             End If

@@ -50,7 +50,7 @@ Public Class DateStrings
             If AsOf = #1/1/1700# Then AsOf = Now
             Dim yearsAgo, monthsAgo, daysAgo, hoursAgo As Integer, result As String = String.Empty
             If DateTime.Compare(DateToCalculate, AsOf) > 0 Then 'Future date
-                Dim daysSpan As New TimeSpan(DateDiff(DateInterval.Day, AsOf, DateToCalculate), 0, 0, 0)
+                Dim daysSpan As TimeSpan = DateToCalculate - AsOf
                 daysAgo = daysSpan.Days
                 ' DateDiff by hour truncates whole elapsed hours, and .Hours keeps only the 0-23
                 ' remainder. At 50 hours apart, daysAgo = 2 and hoursAgo = 2, giving "+2d 2h ".
@@ -64,16 +64,16 @@ Public Class DateStrings
                     ' Intervals are flags added together, so Month + Day = 6. Sums with no Case of
                     ' their own, such as Year + Day, fall to Case Else.
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Month + Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
-                        result = "+" + CType(daysAgo / 30, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
+                        result = "+" + CInt(Math.Floor(daysAgo / 30)).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year
                         ' 365.25 averages in leap years. 800 days gives 2y.
                         Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year + Gallanex.Common.Utilities.DateStrings.AgeInterval.Month
                         Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Round(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year + Gallanex.Common.Utilities.DateStrings.AgeInterval.Month + Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
-                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Round(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
+                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Floor(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
                     Case Else
-                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Round(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
+                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Floor(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
                 End Select
             Else
                 yearsAgo = DateToCalculate.Year
@@ -137,7 +137,7 @@ Public Class DateStrings
                         Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year + Gallanex.Common.Utilities.DateStrings.AgeInterval.Month + Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
                             Result = IIf(yearsAgo <> 0, CStr(yearsAgo) + "y ", "") + IIf(monthsAgo <> 0, CStr(monthsAgo) + "m ", "") + IIf(daysAgo <> 0, CStr(daysAgo) + "d ", "")
                         Case Else
-                            Result = Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Round(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m "
+                            Result = CStr(yearsAgo) + "y " + CStr(monthsAgo) + "m "
                     End Select
                 End If
             End If

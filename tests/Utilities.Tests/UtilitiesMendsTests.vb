@@ -14,4 +14,9 @@ Public Class UtilitiesMendsTests
         Dim d = New DataSetHelper().SelectDistinct("Quantities", t, "Qty")
         Assert.Equal({"5", "7"}, d.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub CalculateAge_in_months_and_days_keeps_the_whole_years()
+        Assert.Equal("12m 3d ", DateStrings.CalculateAge(#1/1/2023#, DateStrings.AgeInterval.MonthsDays, #1/4/2024#))
+    End Sub
 End Class
