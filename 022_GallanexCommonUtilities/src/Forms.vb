@@ -78,7 +78,7 @@ Public Class Forms
             For Each oColumn In oControl.Columns
                 Dim sIndexArray, sWidthArray, sVisibleArray As String
                 For Each sIndexArray In sIndex.Split(";"c)
-                    If sIndexArray.Contains(oColumn.Name & ":") Then
+                    If sIndexArray.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
                         ' The value is everything after the first colon, so "Price:2" sets
                         ' DisplayIndex 2.
                         oColumn.DisplayIndex = Convert.ToInt32(sIndexArray.Substring(sIndexArray.IndexOf(":") + 1))
@@ -86,13 +86,13 @@ Public Class Forms
                     End If
                 Next
                 For Each sWidthArray In sWidth.Split(";"c)
-                    If sWidthArray.Contains(oColumn.Name & ":") Then
+                    If sWidthArray.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
                         oColumn.Width = Convert.ToInt32(sWidthArray.Substring(sWidthArray.IndexOf(":") + 1))
                         Exit For
                     End If
                 Next
                 For Each sVisibleArray In sVisible.Split(";"c)
-                    If sVisibleArray.Contains(oColumn.Name & ":") Then
+                    If sVisibleArray.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
                         ' Expects "True" or "False", as written by Boolean.ToString when saving.
                         oColumn.Visible = Convert.ToBoolean(sVisibleArray.Substring(sVisibleArray.IndexOf(":") + 1))
                         Exit For

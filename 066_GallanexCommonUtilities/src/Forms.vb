@@ -78,7 +78,7 @@ Public Class Forms
                 Dim saDIArray = lsColumnDisplayIndex.Split(";")
                 Dim lsThisColumnDI As String
                 For Each lsThisColumnDI In saDIArray
-                    If lsThisColumnDI.Contains(column.Name & ":") Then
+                    If lsThisColumnDI.StartsWith(column.Name & ":", StringComparison.Ordinal) Then
                         column.DisplayIndex = Convert.ToInt32(lsThisColumnDI.Substring(lsThisColumnDI.IndexOf(":") + 1))
                         Exit For
                     End If
@@ -88,7 +88,7 @@ Public Class Forms
                 Dim saWidthArray = lsColumnWidth.Split(";")
                 Dim lsThisColumnWidth As String
                 For Each lsThisColumnWidth In saWidthArray
-                    If lsThisColumnWidth.Contains(column.Name & ":") Then
+                    If lsThisColumnWidth.StartsWith(column.Name & ":", StringComparison.Ordinal) Then
                         column.Width = Convert.ToInt32(lsThisColumnWidth.Substring(lsThisColumnWidth.IndexOf(":") + 1))
                         Exit For
                     End If
@@ -98,7 +98,7 @@ Public Class Forms
                 Dim saVisibleArray = lsColumnVisible.Split(";")
                 Dim lsThisColumnVisible As String
                 For Each lsThisColumnVisible In saVisibleArray
-                    If lsThisColumnVisible.Contains(column.Name & ":") Then
+                    If lsThisColumnVisible.StartsWith(column.Name & ":", StringComparison.Ordinal) Then
                         ' Parses the "True" or "False" text that Boolean.ToString wrote on save.
                         column.Visible = Convert.ToBoolean(lsThisColumnVisible.Substring(lsThisColumnVisible.IndexOf(":") + 1))
                         Exit For

@@ -184,8 +184,8 @@ Public Class Forms
                 ' set Display order Index
                 For Each sField In sColumnDisplayIndex.Split(";")
 
-                    ' does the substring contain the column name
-                    If sField.Contains(oColumn.Name & ":") Then
+                    ' does the entry start with the column name
+                    If sField.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
 
                         ' get the column order and set it
                         oColumn.DisplayIndex = Convert.ToInt32( _
@@ -201,8 +201,8 @@ Public Class Forms
                 ' set Column Width
                 For Each sWidth In sColumnWidth.Split(";")
 
-                    ' does the substring contain the column name
-                    If sWidth.Contains(oColumn.Name & ":") Then
+                    ' does the entry start with the column name
+                    If sWidth.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
 
                         ' get the column width and set it
                         oColumn.Width = Convert.ToInt32( _
@@ -218,8 +218,8 @@ Public Class Forms
                 ' set Column Visibility
                 For Each sVisible In sColumnVisible.Split(";")
 
-                    ' does the substring contain the column name
-                    If sVisible.Contains(oColumn.Name & ":") Then
+                    ' does the entry start with the column name
+                    If sVisible.StartsWith(oColumn.Name & ":", StringComparison.Ordinal) Then
 
                         ' get the column visibility and set it
                         oColumn.Visible = Convert.ToBoolean( _

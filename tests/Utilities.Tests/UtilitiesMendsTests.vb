@@ -19,4 +19,28 @@ Public Class UtilitiesMendsTests
     Public Sub CalculateAge_in_months_and_days_keeps_the_whole_years()
         Assert.Equal("12m 3d ", DateStrings.CalculateAge(#1/1/2023#, DateStrings.AgeInterval.MonthsDays, #1/4/2024#))
     End Sub
+
+    Public Class GridPrefs
+        Public Values As New Dictionary(Of String, String)
+        Public Function GetValue(ByVal key As String) As String
+            Return If(Values.ContainsKey(key), Values(key), "")
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub RestoreControlGridView_gives_each_column_its_own_width()
+        Using grid As New DataGridView()
+            grid.Name = "People"
+            grid.Columns.Add("FirstName", "First name")
+            grid.Columns.Add("Name", "Name")
+            Dim prefs As New GridPrefs()
+            prefs.Values("People.ColumnDisplayIndex") = "FirstName:0;Name:1;"
+            prefs.Values("People.ColumnWidth") = "FirstName:150;Name:80;"
+            prefs.Values("People.ColumnVisible") = "FirstName:True;Name:True;"
+            Dim o As Object = prefs
+            Gallanex.Common.Utilities.Forms.RestoreControlGridView(grid, o)
+            Assert.Equal(150, grid.Columns("FirstName").Width)
+            Assert.Equal(80, grid.Columns("Name").Width)
+        End Using
+    End Sub
 End Class
