@@ -468,6 +468,7 @@ Public Class GallanexEnumorators
             Case PluginMode.ReportRuntime : Return "Gallanex.UI.Impact.ReportsRuntime.v4"
             Case PluginMode.TaskList : Return "Gallanex.UI.Impact.TaskList.v4"
             Case PluginMode.Tables : Return "Gallanex.UI.Impact.Tables.v4"
+            Case PluginMode.SmartNotes : Return "Gallanex.UI.SmartNotes.v4"
 
             Case Else
                 Return "Unknown plugin name: " & PluginMode.ToString

@@ -2083,7 +2083,7 @@ Public Class GallanexEnumorators
 
 
     ''' <summary>
-    ''' Covers fewer modes than the other lookups. Automate, Components, TablesWeb, SmartNotes and
+    ''' Covers fewer modes than the other lookups. Automate, Components, TablesWeb and
     ''' others fall to Case Else and get "Unknown plugin name: " text. The strings repeat the
     ''' PluginNames values, so a rename must change both places.
     ''' </summary>
@@ -2126,6 +2126,8 @@ Public Class GallanexEnumorators
                 Return "Gallanex.UI.Impact.TaskList.v12"
             Case PluginMode.Activities
                 Return "Gallanex.UI.Impact.Activities.v12"
+            Case PluginMode.SmartNotes
+                Return "Gallanex.UI.SmartNotes.v12"
 
             Case PluginMode.Tables
                 Return "Gallanex.UI.Impact.Tables.v12"

@@ -435,9 +435,8 @@ Public Class GallanexEnumorators
     End Function
     ''' <summary>
     ''' Unlike the functions around it, this matches on PluginMode members, so it keeps working if
-    ''' the numbers change. TablesWeb, Components, SmartNotes, ProjectImpact, TabIndicator, Stellar
-    ''' and CreateMultipleActivities have no case here and fall to Case Else, even though
-    ''' PluginNames.SmartNotes exists.
+    ''' the numbers change. TablesWeb, Components, ProjectImpact, TabIndicator, Stellar and
+    ''' CreateMultipleActivities have no case here and fall to Case Else.
     ''' </summary>
     Shared Function GetPluginName(ByVal PluginMode As PluginMode) As Object
 
@@ -476,6 +475,8 @@ Public Class GallanexEnumorators
                 Return GallanexEnumorators.PluginNames.Exporter
             Case Gallanex.Common.Utilities.GallanexEnumorators.PluginMode.HistoryButtons
                 Return GallanexEnumorators.PluginNames.HistoryButtons
+            Case Gallanex.Common.Utilities.GallanexEnumorators.PluginMode.SmartNotes
+                Return GallanexEnumorators.PluginNames.SmartNotes
             ' The fallback, e.g. "Unknown plugin name: Stellar", has a different prefix from the
             ' "Unknown product name: " used by the other lookups.
             Case Else
