@@ -75,6 +75,10 @@ Public Class Images
    <System.Runtime.InteropServices.DllImport("user32.dll")> _
    Public Shared Function ReleaseDC(ByVal hWnd As IntPtr, ByVal hDc As IntPtr) As IntPtr
    End Function
+
+   <System.Runtime.InteropServices.DllImport("user32.dll")> _
+   Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+   End Function
 #End Region
 
 #Region "Do It Yourself"
@@ -124,13 +128,14 @@ Public Class Images
             rectangle = ctl.RectangleToScreen(rectangle2)
          Else
             rectangle = ctl.Bounds
-            ' With no parent, rectangle2 stays empty, so the non-"under" capture asks for a 0 ×
-            ' 0 area.
+            ' With no parent, the bounds are already in screen coordinates.
             If ctl.Parent IsNot Nothing Then
                rectangle = ctl.Parent.RectangleToScreen(rectangle)
                ' The control's bounds go from parent coordinates to screen coordinates and then
                ' to its own client coordinates. Where the control has a border, this gives
                ' negative X and Y.
+               rectangle2 = ctl.RectangleToClient(rectangle)
+            Else
                rectangle2 = ctl.RectangleToClient(rectangle)
             End If
          End If
@@ -139,6 +144,7 @@ Public Class Images
             Dim visible As Boolean = ctl.Visible
             If visible Then
                ctl.Visible = False
+               If ctl.Parent IsNot Nothing Then ctl.Parent.Update()
                ' Waits one second so the windows underneath can repaint before the desktop is
                ' grabbed. Otherwise the hidden control could still show in the capture.
                System.Threading.Thread.Sleep(1000)
@@ -305,8 +311,9 @@ Public Class Images
             ' The file type is decided by a case-sensitive ".bmp" or ".ico" anywhere in the
             ' path.
             If ImgName.IndexOf(".bmp") <> -1 Then
-               Dim newIcon As Bitmap = CType(System.Drawing.Image.FromFile(ImgName), Bitmap)
-               Return Icon.FromHandle((newIcon.GetHicon))
+               Using newIcon As Bitmap = CType(System.Drawing.Image.FromFile(ImgName), Bitmap)
+                  Return IconFromBitmap(newIcon)
+               End Using
             ElseIf ImgName.IndexOf(".ico") <> -1 Then
                Dim newIcon As New Icon(ImgName)
                Return newIcon
@@ -330,19 +337,23 @@ Public Class Images
       Try
          If cBitmap Is Nothing Then Exit Sub
          Dim cGraphics As Graphics = Graphics.FromImage(cBitmap)
-         cGraphics.SmoothingMode = SmoothingMode.None
+         Try
+            cGraphics.SmoothingMode = SmoothingMode.None
 
-         ' If this resource is missing, PlusSign is Nothing and DrawImage throws.
-         Dim PlusSign As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
-         Dim attributes As New ImageAttributes
-         ' Fuchsia is ARGB 255,255,0,255. Pixels of that colour in the badge are skipped, so
-         ' the target shows through.
-         attributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
-         ' Copies the badge's top-left 13 × 13 pixels to x = 19, y = 0. On a 32-pixel-wide
-         ' bitmap this fills the top-right corner exactly (19 + 13 = 32).
-         cGraphics.DrawImage(PlusSign, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, attributes)
-
-         cGraphics.Dispose()
+            ' If this resource is missing, PlusSign is Nothing and DrawImage throws.
+            Using PlusSign As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
+               Using attributes As New ImageAttributes
+                  ' Fuchsia is ARGB 255,255,0,255. Pixels of that colour in the badge are skipped, so
+                  ' the target shows through.
+                  attributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
+                  ' Copies the badge's top-left 13 × 13 pixels to x = 19, y = 0. On a 32-pixel-wide
+                  ' bitmap this fills the top-right corner exactly (19 + 13 = 32).
+                  cGraphics.DrawImage(PlusSign, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, attributes)
+               End Using
+            End Using
+         Finally
+            cGraphics.Dispose()
+         End Try
       Catch ex As Exception
          Throw ex
       End Try
@@ -357,14 +368,18 @@ Public Class Images
       Try
          If cBitmap Is Nothing Then Return Nothing
          Dim cGraphics As Graphics = Graphics.FromImage(cBitmap)
-         cGraphics.SmoothingMode = SmoothingMode.None
+         Try
+            cGraphics.SmoothingMode = SmoothingMode.None
 
-         Dim PlusSign As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
-         Dim attributes As New ImageAttributes
-         attributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
-         cGraphics.DrawImage(PlusSign, New Rectangle(cBitmap.Height - PlusSign.Height, cBitmap.Width - PlusSign.Width, PlusSign.Width, PlusSign.Height), 0, 0, PlusSign.Width, PlusSign.Height, GraphicsUnit.Pixel, attributes)
-
-         cGraphics.Dispose()
+            Using PlusSign As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
+               Using attributes As New ImageAttributes
+                  attributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
+                  cGraphics.DrawImage(PlusSign, New Rectangle(cBitmap.Width - PlusSign.Width, cBitmap.Height - PlusSign.Height, PlusSign.Width, PlusSign.Height), 0, 0, PlusSign.Width, PlusSign.Height, GraphicsUnit.Pixel, attributes)
+               End Using
+            End Using
+         Finally
+            cGraphics.Dispose()
+         End Try
          Return cBitmap
       Catch ex As Exception
          Throw ex
@@ -379,16 +394,28 @@ Public Class Images
          If cIcon Is Nothing Then Return Nothing
          Return cIcon.ToBitmap
       Catch ex As Exception
-         Return New Bitmap(32, 32, Imaging.PixelFormat.Undefined)
+         Throw ex
       End Try
    End Function
 
    Public Shared Function ConvertBitmaptoIcon(ByRef bitmap As Bitmap) As Icon
       Try
          If bitmap Is Nothing Then Return Nothing
-         Return Icon.FromHandle(bitmap.GetHicon)
+         Return IconFromBitmap(bitmap)
       Catch ex As Exception
-         Return New Icon(CStr(32), 32, 0)
+         Throw ex
+      End Try
+   End Function
+
+   ''' <summary>
+   ''' Returns an Icon that owns its own copy of the bitmap's HICON, then destroys that HICON.
+   ''' </summary>
+   Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As Icon
+      Dim hIcon As IntPtr = bmp.GetHicon
+      Try
+         Return CType(Icon.FromHandle(hIcon).Clone, Icon)
+      Finally
+         DestroyIcon(hIcon)
       End Try
    End Function
 
@@ -400,14 +427,18 @@ Public Class Images
          Dim ratio As Single = CSng(origImage.Height) / origImage.Width
          Dim thumbHt As Integer = CInt(thumbWidth * ratio)
          Dim thumbImage As Bitmap
+         Dim thumbFormat As Imaging.PixelFormat = origImage.PixelFormat
+         If (thumbFormat And Imaging.PixelFormat.Indexed) = Imaging.PixelFormat.Indexed Then
+            thumbFormat = Imaging.PixelFormat.Format32bppArgb
+         End If
          ' Never enlarges: when the scaled height reaches the source height, the image is
          ' copied at its original size.
          If thumbHt >= origImage.Height Then
             ' The thumbnail takes the source pixel format. Graphics.FromImage rejects indexed
-            ' formats, so indexed sources fail here.
-            thumbImage = New Bitmap(origImage.Width, origImage.Height, origImage.PixelFormat)
+            ' formats, so indexed sources are drawn into 32bpp ARGB instead.
+            thumbImage = New Bitmap(origImage.Width, origImage.Height, thumbFormat)
          Else
-            thumbImage = New Bitmap(thumbWidth, thumbHt, origImage.PixelFormat)
+            thumbImage = New Bitmap(thumbWidth, thumbHt, thumbFormat)
          End If
 
          Dim g As Graphics = Graphics.FromImage(thumbImage)
@@ -422,6 +453,7 @@ Public Class Images
             Dim rect As New Rectangle(0, 0, thumbWidth, thumbHt)
             g.DrawImage(origImage, rect, 0, 0, origImage.Width, origImage.Height, GraphicsUnit.Pixel)
          End If
+         g.Dispose()
          Return thumbImage
       Catch ex As Exception
          Throw ex
@@ -444,7 +476,7 @@ Public Class Images
          g.DrawImage(cBitmap, New Rectangle(0, 0, 16, 16), New Rectangle(0, 0, cBitmap.Width, cBitmap.Height), GraphicsUnit.Pixel)
          Return cNewBitmap
       Catch ex As Exception
-         Return New Bitmap(16, 16, Imaging.PixelFormat.Undefined)
+         Throw ex
       End Try
    End Function
 
@@ -465,9 +497,11 @@ Public Class Images
          ' Stretches to 16 × 16 without keeping the aspect ratio.
          cGraphics.DrawImage(cBitmap, 0, 0, cNewBitmap.Width, cNewBitmap.Height)
 
+         cGraphics.Dispose()
+         DirectCast(cWhite, SolidBrush).Dispose()
          Return cNewBitmap
       Catch ex As Exception
-         Return New Bitmap(16, 16, Imaging.PixelFormat.Undefined)
+         Throw ex
       End Try
    End Function
 #End Region
@@ -530,19 +564,19 @@ Public Class Images
             Dim newGreen As Integer = pixelColor.G + brightnessvalue
             Dim newBlue As Integer = pixelColor.B + brightnessvalue
             If newRed < 0 Then
-               newRed = 1
+               newRed = 0
             End If
             If newRed > 255 Then
                newRed = 255
             End If
             If newGreen < 0 Then
-               newGreen = 1
+               newGreen = 0
             End If
             If newGreen > 255 Then
                newGreen = 255
             End If
             If newBlue < 0 Then
-               newBlue = 1
+               newBlue = 0
             End If
             If newBlue > 255 Then
                newBlue = 255

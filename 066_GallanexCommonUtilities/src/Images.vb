@@ -189,12 +189,11 @@ Public Class Images
                 ' back into this control's client coordinates. A control with a 2 pixel border
                 ' gets Relative.X = -2, so its frame is captured too.
                 Absolute = ctl.Bounds
-                ' Without a parent, Relative keeps its default empty rectangle and Absolute
-                ' stays in Bounds coordinates.
+                ' Without a parent, Bounds is already in screen coordinates.
                 If (Not (ctl.Parent Is Nothing)) Then
                     Absolute = ctl.Parent.RectangleToScreen(Absolute)
-                    Relative = ctl.RectangleToClient(Absolute)
                 End If
+                Relative = ctl.RectangleToClient(Absolute)
             End If
 
             ' With under set, the control is hidden and the desktop is copied at its screen
@@ -204,6 +203,7 @@ Public Class Images
                 If (PreviousVisibleState) Then
                     'From the .NET help: 'This property will not become False until all parent controls are also set to False'
                     ctl.Visible = False
+                    If ctl.Parent IsNot Nothing Then ctl.Parent.Update()
                     ' Pause so the uncovered area can be redrawn before the copy. Each such
                     ' call blocks the calling thread for one second.
                     System.Threading.Thread.Sleep(1000)
@@ -476,8 +476,9 @@ Public Class Images
                 ' file or any other extension falls through and the function returns Nothing.
                 If strFile.IndexOf(".bmp") <> -1 Then
                     bmp = CType(Image.FromFile(strFile), Bitmap)
-                    ' Icon.FromHandle does not take ownership of the HICON from GetHicon.
-                    GetIconFromFile = Icon.FromHandle(bmp.GetHicon())
+                    Using bmp
+                        GetIconFromFile = IconFromBitmap(bmp)
+                    End Using
                     Return GetIconFromFile
                 Else
                     If strFile.IndexOf(".ico") <> -1 Then
@@ -560,16 +561,23 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             End If
 
             cGraphics = Graphics.FromImage(cBitmap)
-            cGraphics.SmoothingMode = SmoothingMode.None
-            cBitmapPlusSign = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
+            Try
+                cGraphics.SmoothingMode = SmoothingMode.None
+                cBitmapPlusSign = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
 
-            cImageAttributes = New ImageAttributes()
-            cImageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
-            ' Draws the top-left 13x13 of the plus-sign bitmap at x 19 to 31, y 0 to 12: the
-            ' top-right corner of a 32 pixel image, with fuchsia keyed out. If the resource is
-            ' missing, cBitmapPlusSign is Nothing and DrawImage throws.
-            cGraphics.DrawImage(cBitmapPlusSign, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, cImageAttributes)
-            cGraphics.Dispose()
+                cImageAttributes = New ImageAttributes()
+                Using cBitmapPlusSign
+                    Using cImageAttributes
+                        cImageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
+                        ' Draws the top-left 13x13 of the plus-sign bitmap at x 19 to 31, y 0 to 12: the
+                        ' top-right corner of a 32 pixel image, with fuchsia keyed out. If the resource is
+                        ' missing, cBitmapPlusSign is Nothing and DrawImage throws.
+                        cGraphics.DrawImage(cBitmapPlusSign, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, cImageAttributes)
+                    End Using
+                End Using
+            Finally
+                cGraphics.Dispose()
+            End Try
         Catch ex As Exception
             Throw ex
         End Try
@@ -593,8 +601,7 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             Return (cIcon.ToBitmap)
 
         Catch ex As Exception
-            ' On any failure, a 32x32 bitmap is built instead of rethrowing.
-            Return (New Bitmap(32, 32, PixelFormat.Undefined))
+            Throw ex
         End Try
 #End Region
     End Function
@@ -611,11 +618,23 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             If bitmap Is Nothing Then
                 Return Nothing
             End If
-            Return Icon.FromHandle(bitmap.GetHicon())
+            Return IconFromBitmap(bitmap)
         Catch ex As Exception
-            Return (New Icon(CStr(32), 32, 0))
+            Throw ex
         End Try
 #End Region
+    End Function
+
+    ''' <summary>
+    ''' Returns an Icon that owns its own copy of the bitmap's HICON, then destroys that HICON.
+    ''' </summary>
+    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As Icon
+        Dim hIcon As IntPtr = bmp.GetHicon()
+        Try
+            Return CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        Finally
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Try
     End Function
 
     ''' <summary>
@@ -657,13 +676,17 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             ' The thumbnail is never enlarged: if the computed height reaches the original
             ' height, an original-size copy is made. For example, 400x300 with thumbWidth 500
             ' gives 375, which yields a 400x300 copy.
+            Dim thumbFormat As PixelFormat = origImage.PixelFormat
+            If (thumbFormat And PixelFormat.Indexed) = PixelFormat.Indexed Then
+                thumbFormat = PixelFormat.Format32bppArgb
+            End If
             If thumbHeight >= origImage.Height Then
                 ' The source pixel format is reused. Graphics.FromImage fails on indexed
-                ' formats, so such sources throw here.
-                thumb = New Bitmap(origImage.Width, origImage.Height, origImage.PixelFormat)
+                ' formats, so such sources are drawn into 32bpp ARGB instead.
+                thumb = New Bitmap(origImage.Width, origImage.Height, thumbFormat)
             Else
                 'Create a new blank image
-                thumb = New Bitmap(thumbWidth, thumbHeight, origImage.PixelFormat)
+                thumb = New Bitmap(thumbWidth, thumbHeight, thumbFormat)
             End If
 
 
@@ -681,6 +704,7 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
                 rc = New Rectangle(0, 0, thumbWidth, thumbHeight)
             End If
             graphic.DrawImage(origImage, rc, 0, 0, origImage.Width, origImage.Height, GraphicsUnit.Pixel)
+            graphic.Dispose()
 
             'Return the new image
             Return thumb
@@ -723,8 +747,7 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             ConvertIcontoBitmap16 = cBitmap16
 
         Catch ex As Exception
-            ' On any failure, a 16x16 bitmap is built instead of rethrowing.
-            Return (New Bitmap(16, 16, PixelFormat.Undefined))
+            Throw ex
         End Try
 #End Region
     End Function
@@ -757,11 +780,12 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             cGraphics.FillRectangle(cBrush, 0, 0, cBitmap16.Width, cBitmap16.Height)
             cGraphics.DrawImage(cBitmap, 0, 0, cBitmap16.Width, cBitmap16.Height)
 
+            cGraphics.Dispose()
+            DirectCast(cBrush, SolidBrush).Dispose()
             ConvertBitmap32toBitmap16 = cBitmap16
 
         Catch ex As Exception
-            ' On any failure, a 16x16 bitmap is built instead of rethrowing.
-            Return (New Bitmap(16, 16, PixelFormat.Undefined))
+            Throw ex
         End Try
 #End Region
     End Function
@@ -855,14 +879,14 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
                 g = bmc.G
                 bl = bmc.B
                 r1 = r + brightnessvalue
-                If r1 < 0 Then r1 = 1
+                If r1 < 0 Then r1 = 0
                 ' Values above 255 are clamped; for example, 250 + 20 gives 255.
                 If r1 > 255 Then r1 = 255
                 g1 = g + brightnessvalue
-                If g1 < 0 Then g1 = 1
+                If g1 < 0 Then g1 = 0
                 If g1 > 255 Then g1 = 255
                 b1 = bl + brightnessvalue
-                If b1 < 0 Then b1 = 1
+                If b1 < 0 Then b1 = 0
                 If b1 > 255 Then b1 = 255
                 ' Color.FromArgb(r, g, b) sets alpha to 255, so transparent pixels become
                 ' opaque. SetPixel throws on indexed pixel formats.

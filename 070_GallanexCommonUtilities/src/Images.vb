@@ -54,6 +54,9 @@ Public Class Images
     <DllImport("user32.dll")> Public Shared Function ReleaseDC(ByVal hWnd As IntPtr, ByVal hDc As IntPtr) As IntPtr
     End Function
 
+    <DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
     Public Shared Function CaptureWindow(ByVal wndHWND As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer) As Bitmap
         Try
             Dim destDC As IntPtr
@@ -105,11 +108,11 @@ Public Class Images
 
                 If Not (ctl.Parent Is Nothing) Then
                     windowRect = ctl.Parent.RectangleToScreen(windowRect)
-                    ' The control's screen rectangle is mapped back into its own client
-                    ' coordinates. This gives the offset that the client-area DC needs to cover
-                    ' the whole control. Without a parent, clientRect stays empty.
-                    clientRect = ctl.RectangleToClient(windowRect)
                 End If
+                ' The control's screen rectangle is mapped back into its own client
+                ' coordinates. This gives the offset that the client-area DC needs to cover
+                ' the whole control. Without a parent, Bounds is already in screen coordinates.
+                clientRect = ctl.RectangleToClient(windowRect)
             End If
 
             If under Then
@@ -117,6 +120,7 @@ Public Class Images
                 wasVisible = ctl.Visible
                 If wasVisible Then
                     ctl.Visible = False
+                    If ctl.Parent IsNot Nothing Then ctl.Parent.Update()
                     ' Hiding the control and pausing one second gives the windows behind it time
                     ' to repaint, so the desktop capture shows what lies underneath. The calling
                     ' thread is blocked for that second.
@@ -332,8 +336,9 @@ Public Class Images
                 ' through and returns Nothing.
                 If strIconPath.IndexOf(".bmp") <> -1 Then
                     ' Image.FromFile keeps the file locked while the loaded bitmap is alive.
-                    Dim bmp As Bitmap = DirectCast(Image.FromFile(strIconPath), Bitmap)
-                    Return Icon.FromHandle(bmp.GetHicon())
+                    Using bmp As Bitmap = DirectCast(Image.FromFile(strIconPath), Bitmap)
+                        Return IconFromBitmap(bmp)
+                    End Using
                 ElseIf strIconPath.IndexOf(".ico") <> -1 Then
                     Dim icon As New Icon(strIconPath)
                     Return icon
@@ -353,15 +358,20 @@ Public Class Images
                 Exit Sub
             End If
             Dim cGDI As Graphics = Graphics.FromImage(cBitmap)
-            cGDI.SmoothingMode = Drawing2D.SmoothingMode.None
-            Dim imageToDraw As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
-            Dim imageAttributes As New ImageAttributes()
-            imageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
-            ' The top-left 13 by 13 pixels of the badge go at x 19. On a 32-pixel-wide bitmap that
-            ' ends exactly at the right edge (19 + 13 = 32), placing the badge in the top-right
-            ' corner. Fuchsia pixels are keyed out as transparent.
-            cGDI.DrawImage(imageToDraw, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, imageAttributes)
-            cGDI.Dispose()
+            Try
+                cGDI.SmoothingMode = Drawing2D.SmoothingMode.None
+                Using imageToDraw As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
+                    Using imageAttributes As New ImageAttributes()
+                        imageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
+                        ' The top-left 13 by 13 pixels of the badge go at x 19. On a 32-pixel-wide bitmap that
+                        ' ends exactly at the right edge (19 + 13 = 32), placing the badge in the top-right
+                        ' corner. Fuchsia pixels are keyed out as transparent.
+                        cGDI.DrawImage(imageToDraw, New Rectangle(19, 0, 13, 13), 0, 0, 13, 13, GraphicsUnit.Pixel, imageAttributes)
+                    End Using
+                End Using
+            Finally
+                cGDI.Dispose()
+            End Try
         Catch Ex As Exception
             Throw Ex
         End Try
@@ -375,14 +385,18 @@ Public Class Images
                 Return Nothing
             End If
             Dim cGDI As Graphics = Graphics.FromImage(cBitmap)
-            cGDI.SmoothingMode = Drawing2D.SmoothingMode.None
-            Dim imageToDraw As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
-            Dim imageAttributes As New ImageAttributes()
-            imageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
-            ' For a square bitmap, both offsets equal the side length minus the badge size, so the
-            ' badge sits in the bottom-right corner.
-            cGDI.DrawImage(imageToDraw, New Rectangle(cBitmap.Height - imageToDraw.Height, cBitmap.Width - imageToDraw.Width, imageToDraw.Width, imageToDraw.Height), 0, 0, imageToDraw.Width, imageToDraw.Height, GraphicsUnit.Pixel, imageAttributes)
-            cGDI.Dispose()
+            Try
+                cGDI.SmoothingMode = Drawing2D.SmoothingMode.None
+                Using imageToDraw As Bitmap = GetEmbeddedBitmap("GALLANEXPlusSign32.bmp")
+                    Using imageAttributes As New ImageAttributes()
+                        imageAttributes.SetColorKey(Color.Fuchsia, Color.Fuchsia, ColorAdjustType.Bitmap)
+                        ' The badge sits in the bottom-right corner.
+                        cGDI.DrawImage(imageToDraw, New Rectangle(cBitmap.Width - imageToDraw.Width, cBitmap.Height - imageToDraw.Height, imageToDraw.Width, imageToDraw.Height), 0, 0, imageToDraw.Width, imageToDraw.Height, GraphicsUnit.Pixel, imageAttributes)
+                    End Using
+                End Using
+            Finally
+                cGDI.Dispose()
+            End Try
             ' The same instance that was drawn on is returned, not a copy.
             Return cBitmap
         Catch Ex As Exception
@@ -405,7 +419,7 @@ Public Class Images
             End If
             Return cIcon.ToBitmap
         Catch Ex As Exception
-            Return New Bitmap(32, 32, PixelFormat.Undefined)
+            Throw Ex
         End Try
     End Function
     ''' <summary>
@@ -420,10 +434,22 @@ Public Class Images
                 Return Nothing
             Else
                 ' The icon takes the bitmap's own size. It is not resized to 32x32.
-                Return Icon.FromHandle(bitmap.GetHicon)
+                Return IconFromBitmap(bitmap)
             End If
         Catch Ex As Exception
-            Return New Icon(32, 32, 0)
+            Throw Ex
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Returns an Icon that owns its own copy of the bitmap's HICON, then destroys that HICON.
+    ''' </summary>
+    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As Icon
+        Dim hIcon As IntPtr = bmp.GetHicon()
+        Try
+            Return CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        Finally
+            DestroyIcon(hIcon)
         End Try
     End Function
 
@@ -444,18 +470,22 @@ Public Class Images
             Dim thumbHeight As Integer = CInt(thumbWidth * Ratio)
 
             Dim thumb As Image
+            ' Graphics.FromImage rejects indexed pixel formats, so a palette-based source is
+            ' drawn into 32bpp ARGB instead.
+            Dim thumbFormat As PixelFormat = origImage.PixelFormat
+            If (thumbFormat And PixelFormat.Indexed) = PixelFormat.Indexed Then
+                thumbFormat = PixelFormat.Format32bppArgb
+            End If
 
             ' No upscaling: when the scaled height would reach the original height, the thumbnail
             ' keeps the original size. Example: 400x300 at thumbWidth 100 gives ratio 0.75 and
             ' height 75.
             If thumbHeight >= origImage.Height Then
-                thumb = New Bitmap(origImage.Width, origImage.Height, origImage.PixelFormat)
+                thumb = New Bitmap(origImage.Width, origImage.Height, thumbFormat)
             Else
-                thumb = New Bitmap(thumbWidth, thumbHeight, origImage.PixelFormat)
+                thumb = New Bitmap(thumbWidth, thumbHeight, thumbFormat)
             End If
 
-            ' Graphics.FromImage rejects indexed pixel formats, so a palette-based source makes
-            ' this throw.
             Dim g As Graphics = Graphics.FromImage(thumb)
 
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
@@ -471,6 +501,7 @@ Public Class Images
             End If
 
             g.DrawImage(origImage, rect, 0, 0, origImage.Width, origImage.Height, GraphicsUnit.Pixel)
+            g.Dispose()
 
             Return thumb
         Catch Ex As Exception
@@ -496,7 +527,7 @@ Public Class Images
             iGDI.DrawImage(iBit, New Rectangle(0, 0, 16, 16), New Rectangle(0, 0, iBit.Width, iBit.Height), GraphicsUnit.Pixel)
             Return iBit16
         Catch Ex As Exception
-            Return New Bitmap(16, 16, PixelFormat.Undefined)
+            Throw Ex
         End Try
     End Function
     ''' <summary>
@@ -518,9 +549,11 @@ Public Class Images
             ' than transparent.
             iGDI.FillRectangle(iBrush, 0, 0, iBit.Width, iBit.Height)
             iGDI.DrawImage(cBitmap, 0, 0, iBit.Width, iBit.Height)
+            iGDI.Dispose()
+            iBrush.Dispose()
             Return iBit
         Catch Ex As Exception
-            Return New Bitmap(16, 16, PixelFormat.Undefined)
+            Throw Ex
         End Try
     End Function
 
@@ -574,19 +607,19 @@ Public Class Images
                 g = p.G + brightnessvalue
                 c = p.B + brightnessvalue
                 If r < 0 Then
-                    r = 1
+                    r = 0
                 End If
                 If r > 255 Then
                     r = 255
                 End If
                 If g < 0 Then
-                    g = 1
+                    g = 0
                 End If
                 If g > 255 Then
                     g = 255
                 End If
                 If c < 0 Then
-                    c = 1
+                    c = 0
                 End If
                 If c > 255 Then
                     c = 255

@@ -43,4 +43,13 @@ Public Class UtilitiesMendsTests
             Assert.Equal(80, grid.Columns("Name").Width)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CreateThumbNail_of_an_indexed_image()
+        Using gif As New Bitmap(40, 20, Imaging.PixelFormat.Format8bppIndexed)
+            Dim thumb = Images.CreateThumbNail(gif, 10)
+            Assert.Equal(10, thumb.Width)
+            Assert.Equal(5, thumb.Height)
+        End Using
+    End Sub
 End Class
