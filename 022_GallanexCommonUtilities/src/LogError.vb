@@ -68,9 +68,9 @@ Public NotInheritable Class LogError
 
 #Region " Write() "
     Public Overloads Shared Sub Write(ByVal myException As Exception, ByVal sDescription As String)
-        ' Source is used as both plugin name and version. It must not be Nothing here: this line
-        ' runs outside any Try, so a NullReferenceException would reach the caller.
-        Write(myException, sDescription, myException.Source.ToString(), myException.Source.ToString(), "plugin@vendor.example", "")
+        ' Source is used as both plugin name and version. It may be Nothing here; it is passed
+        ' on as is, without being dereferenced.
+        Write(myException, sDescription, myException.Source, myException.Source, "plugin@vendor.example", "")
     End Sub
     Public Overloads Shared Sub Write(ByVal myException As Exception, ByVal sDescription As String, ByVal sPluginName As String, ByVal sPluginVersion As String)
         Write(myException, sDescription, sPluginName, sPluginVersion, "plugin@vendor.example", "")
@@ -194,8 +194,9 @@ Public NotInheritable Class LogError
 
             Catch ex As Exception
                 ' Any failure while formatting, for example inside GetVersionInfo, replaces the
-                ' log text with the current call stack. The e-mail text stays empty in that case.
-                sAMERICAN_EXCEP_CAPS = EnhancedStackTrace()
+                ' log and e-mail text with the exception chain and the current call stack.
+                sAMERICAN_EXCEP_CAPS = "ROUTINE:       " & sRoutine & Environment.NewLine & ExceptionToString(myException) & EnhancedStackTrace()
+                sEuropeanExcep = sAMERICAN_EXCEP_CAPS
             End Try
 
             Try
@@ -213,93 +214,93 @@ Public NotInheritable Class LogError
             End Try
 
             If LogErrorLevel = 3 Then
-                Dim objResponse As New frmError
+                Using objResponse As New frmError
 
-                If myException.Source Is Nothing Then
-                    ' A Nothing Source falls back to the fixed product text in the window title.
-                    objResponse.Text = "Unanticipated Anomaly" & " -" & "Gallanex Computing"
-                Else
-                    objResponse.Text = "Unanticipated Anomaly" & " -" & myException.Source
-                End If
-                objResponse.txtRoutine.Text = sRoutine & " threw an error!"
-                If myException.TargetSite Is Nothing Then
-                    objResponse.txtTarget.Text = ""
-                Else
-                    objResponse.txtTarget.Text = myException.TargetSite.Name
-                End If
+                    If myException.Source Is Nothing Then
+                        ' A Nothing Source falls back to the fixed product text in the window title.
+                        objResponse.Text = "Unanticipated Anomaly" & " -" & "Gallanex Computing"
+                    Else
+                        objResponse.Text = "Unanticipated Anomaly" & " -" & myException.Source
+                    End If
+                    objResponse.txtRoutine.Text = sRoutine & " threw an error!"
+                    If myException.TargetSite Is Nothing Then
+                        objResponse.txtTarget.Text = ""
+                    Else
+                        objResponse.txtTarget.Text = myException.TargetSite.Name
+                    End If
 
-                objResponse.txtType.Text = myException.GetType.ToString()
-                If myException.Message Is Nothing Then
-                    objResponse.txtMessage.Text = ""
-                Else
-                    objResponse.txtMessage.Text = myException.Message
-                    objResponse.txtMessage2.Text = myException.Message
-                End If
+                    objResponse.txtType.Text = myException.GetType.ToString()
+                    If myException.Message Is Nothing Then
+                        objResponse.txtMessage.Text = ""
+                    Else
+                        objResponse.txtMessage.Text = myException.Message
+                        objResponse.txtMessage2.Text = myException.Message
+                    End If
 
-                If myException.Source Is Nothing Then
-                    objResponse.txtSource.Text = ""
-                Else
-                    objResponse.txtSource.Text = CStr(IIf(myException.Source Is Nothing, _
-                                                    "Gallanex Computing", myException.Source))
+                    If myException.Source Is Nothing Then
+                        objResponse.txtSource.Text = ""
+                    Else
+                        objResponse.txtSource.Text = CStr(IIf(myException.Source Is Nothing, _
+                                                        "Gallanex Computing", myException.Source))
 
-                End If
+                    End If
 
-                If sAMERICAN_EXCEP_CAPS Is Nothing Then
-                    objResponse.TextBox1.Text = ""
-                Else
-                    objResponse.TextBox1.Text = sAMERICAN_EXCEP_CAPS
-                End If
+                    If sAMERICAN_EXCEP_CAPS Is Nothing Then
+                        objResponse.TextBox1.Text = ""
+                    Else
+                        objResponse.TextBox1.Text = sAMERICAN_EXCEP_CAPS
+                    End If
 
-                ' The form's returnValue chooses the follow-up. "BREAK" stops in the debugger and
-                ' "EMAIL" opens a prefilled message. Any other value just closes the dialog.
-                objResponse.ShowDialog()
-                If objResponse.returnValue.ToString() = "BREAK" Then
-                    ' On the .NET Framework, with no debugger attached, this prompts the user to
-                    ' attach one.
-                    Debugger.Break()
-                End If
-                If objResponse.returnValue.ToString() = "EMAIL" Then
-                    Try
-                        Dim SaveFileNames(4) As String
-                        ' The subject is month and day padded to two digits, then the year, a
-                        ' colon and the rounded minutes since midnight. For example, the 7th of
-                        ' March at 14:30:40 gives "0307" plus the four-digit year, then ":871".
-                        ' Math.Round rounds halves to even, so 870.5 gives 870.
-                        SaveFileNames(0) = Now.Month.ToString.PadLeft(2, CType("0", Char))
-                        SaveFileNames(1) = Now.Day.ToString.PadLeft(2, CType("0", Char))
-                        SaveFileNames(2) = Now.Year.ToString.PadLeft(2, CType("0", Char))
-                        SaveFileNames(3) = ":"
-                        SaveFileNames(4) = Math.Round(System.DateTime.Now.TimeOfDay.TotalMinutes).ToString()
+                    ' The form's returnValue chooses the follow-up. "BREAK" stops in the debugger and
+                    ' "EMAIL" opens a prefilled message. Any other value just closes the dialog.
+                    objResponse.ShowDialog()
+                    If objResponse.returnValue.ToString() = "BREAK" Then
+                        ' On the .NET Framework, with no debugger attached, this prompts the user to
+                        ' attach one.
+                        Debugger.Break()
+                    End If
+                    If objResponse.returnValue.ToString() = "EMAIL" Then
+                        Try
+                            Dim SaveFileNames(4) As String
+                            ' The subject is month and day padded to two digits, then the year, a
+                            ' colon and the rounded minutes since midnight. For example, the 7th of
+                            ' March at 14:30:40 gives "0307" plus the four-digit year, then ":871".
+                            ' Math.Round rounds halves to even, so 870.5 gives 870.
+                            SaveFileNames(0) = Now.Month.ToString.PadLeft(2, CType("0", Char))
+                            SaveFileNames(1) = Now.Day.ToString.PadLeft(2, CType("0", Char))
+                            SaveFileNames(2) = Now.Year.ToString.PadLeft(2, CType("0", Char))
+                            SaveFileNames(3) = ":"
+                            SaveFileNames(4) = Math.Round(System.DateTime.Now.TimeOfDay.TotalMinutes).ToString()
 
-                        Dim sEmailSubject As String = String.Concat(SaveFileNames)
+                            Dim sEmailSubject As String = String.Concat(SaveFileNames)
 
-                        sEuropeanExcep &= sEuropeanExcep
 
-                        'If a user can be identified for an error then the developer can share the specific danger
-                        'Otherwise the developer must go through testing to identify the route of the particular error with the particular data
+                            'If a user can be identified for an error then the developer can share the specific danger
+                            'Otherwise the developer must go through testing to identify the route of the particular error with the particular data
 
-                        sEuropeanExcep = "email:       " & objResponse.txtContactEmail.Text & Environment.NewLine & _
-                        "%0Aphone:        " & objResponse.txtContactPhome.Text & Environment.NewLine & _
-                        Environment.NewLine & "%0A" & sEuropeanExcep
+                            sEuropeanExcep = "email:       " & objResponse.txtContactEmail.Text & Environment.NewLine & _
+                            "%0Aphone:        " & objResponse.txtContactPhome.Text & Environment.NewLine & _
+                            Environment.NewLine & "%0A" & sEuropeanExcep
 
-                        Dim emailToAddr As String = "exceptions@vendor.example"
+                            Dim emailToAddr As String = "exceptions@vendor.example"
 
-                        ' Source is used as is here. A Nothing Source yields a subject ending in "
-                        ' - ".
-                        Dim emailSubject As String = sEmailSubject & " - " & myException.Source
+                            ' Source is used as is here. A Nothing Source yields a subject ending in "
+                            ' - ".
+                            Dim emailSubject As String = sEmailSubject & " - " & myException.Source
 
-                        Dim emailBody As String = "FROM:          " & sFromFullName & Environment.NewLine & _
-                        "%0AEMAIL:         " & sEmailFromAddress & Environment.NewLine & _
-                        "%0A" & sEuropeanExcep 'Had trouble with & mark earlier
+                            Dim emailBody As String = "FROM:          " & sFromFullName & Environment.NewLine & _
+                            "%0AEMAIL:         " & sEmailFromAddress & Environment.NewLine & _
+                            "%0A" & sEuropeanExcep 'Had trouble with & mark earlier
 
-                        OpenEmail(emailToAddr, emailSubject, emailBody)
+                            OpenEmail(emailToAddr, emailSubject, emailBody)
 
-                    Catch ex As Exception
-                        ' Failures in building or opening the e-mail are reported here, so the
-                        ' outer "Impact Debugger" box is not shown for them.
-                        MessageBox.Show("Email failed to send:" & Environment.NewLine & Environment.NewLine & ex.Message, "Gallanex", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    End Try
-                End If
+                        Catch ex As Exception
+                            ' Failures in building or opening the e-mail are reported here, so the
+                            ' outer "Impact Debugger" box is not shown for them.
+                            MessageBox.Show("Email failed to send:" & Environment.NewLine & Environment.NewLine & ex.Message, "Gallanex", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End Try
+                    End If
+                End Using
             End If
         Catch eX As Exception
             MessageBox.Show(eX.Message, "Impact Debugger", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -342,14 +343,14 @@ Public NotInheritable Class LogError
             EmailAppOpen = True
 
         Catch exOpen1 As Exception
-            ' The URL is built as mailto:address?subject=...&body=.... Only the %0A sequences
-            ' already in the body act as line breaks in it.
+            ' The URL is built as mailto:address?subject=...&body=.... Subject and body are
+            ' percent-encoded; the body's %0A markers are dropped and its own line breaks kept.
             Dim emailStr As String
             emailStr = EmailAddress
             emailStr = "mailto:" & emailStr
-            emailStr = emailStr & ("?subject=" & Subject)
-            emailStr = CStr(emailStr & IIf(Subject = "", "?", "&"))
-            emailStr = emailStr & ("body=" & Body)
+            emailStr = emailStr & ("?subject=" & Uri.EscapeDataString(If(Subject, "")))
+            emailStr = emailStr & "&"
+            emailStr = emailStr & ("body=" & Uri.EscapeDataString(If(Body, "").Replace("%0A", "")))
             Try
                 System.Diagnostics.Process.Start(emailStr)
             Catch exOpen2 As Exception

@@ -41,9 +41,8 @@ Public NotInheritable Class LogError
     End Property
 
     Public Shared Sub Write(ByVal myException As Exception, ByVal sDescription As String)
-        ' Source is read outside any Try, so it must be set. It is passed as both plugin name and
-        ' version.
-        Write(myException, sDescription, myException.Source.ToString, myException.Source.ToString, "support@mailhost.example", "")
+        ' Source is passed as is, Nothing too, as both plugin name and version.
+        Write(myException, sDescription, myException.Source, myException.Source, "support@mailhost.example", "")
     End Sub
     Public Shared Sub Write(ByVal myException As Exception, ByVal sDescription As String, ByVal sPluginName As String, ByVal sPluginVersion As String)
         Write(myException, sDescription, sPluginName, sPluginVersion, "support@mailhost.example", "")
@@ -126,9 +125,9 @@ Public NotInheritable Class LogError
                 End If
             Catch ex As Exception
                 ' If building the report throws (for example while reading the module's file
-                ' version), the log still gets an entry. It holds the stack of this call, not the
-                ' exception's stack.
-                sErrorInfo = LogError.EnhancedStackTrace
+                ' version), the log still gets an entry: the exception chain and the stack of
+                ' this call.
+                sErrorInfo = "ROUTINE:       " & sRoutine & Environment.NewLine & LogError.ExceptionToString(myException) & LogError.EnhancedStackTrace
             End Try
 
             ' Write Log to text file
@@ -160,40 +159,41 @@ Public NotInheritable Class LogError
 
 
             If LogErrorLevel = 3 Then
-                Dim form1 As New frmError
+                Using form1 As New frmError
 
-                ' Without a Source, the form falls back to a generic title.
-                If myException.Source Is Nothing Then
-                    form1.Text = "Unanticipated Anomaly"
-                    form1.lblHeader.Text = "Unanticipated Anomaly"
-                Else
-                    form1.Text = myException.Source
-                    form1.lblHeader.Text = "Unanticipated anomaly in " & sRoutine
-                End If
-
-
-                If myException.Message Is Nothing Then
-                    form1.lblMessage1.Text = ""
-                Else
-                    If Not myException.TargetSite Is Nothing Then
-                        form1.lblMessage1.Text = myException.TargetSite.Name
+                    ' Without a Source, the form falls back to a generic title.
+                    If myException.Source Is Nothing Then
+                        form1.Text = "Unanticipated Anomaly"
+                        form1.lblHeader.Text = "Unanticipated Anomaly"
+                    Else
+                        form1.Text = myException.Source
+                        form1.lblHeader.Text = "Unanticipated anomaly in " & sRoutine
                     End If
 
-                    form1.lblMessage2.Text = myException.Message
-                End If
 
-                If sErrorInfo Is Nothing Then
-                    form1.TextBox1.Text = ""
-                Else
-                    form1.TextBox1.Text = sErrorInfo
-                End If
+                    If myException.Message Is Nothing Then
+                        form1.lblMessage1.Text = ""
+                    Else
+                        If Not myException.TargetSite Is Nothing Then
+                            form1.lblMessage1.Text = myException.TargetSite.Name
+                        End If
 
-                form1.ShowDialog()
-                ' The error form can ask to stop in the debugger at the point where Write was
-                ' called.
-                If form1.returnValue.ToString = "BREAK" Then
-                    System.Diagnostics.Debugger.Break()
-                End If
+                        form1.lblMessage2.Text = myException.Message
+                    End If
+
+                    If sErrorInfo Is Nothing Then
+                        form1.TextBox1.Text = ""
+                    Else
+                        form1.TextBox1.Text = sErrorInfo
+                    End If
+
+                    form1.ShowDialog()
+                    ' The error form can ask to stop in the debugger at the point where Write was
+                    ' called.
+                    If form1.returnValue.ToString = "BREAK" Then
+                        System.Diagnostics.Debugger.Break()
+                    End If
+                End Using
             End If
 
         Catch exBlah As Exception
@@ -225,9 +225,9 @@ Public NotInheritable Class LogError
         Catch ex As Exception
             Dim sTEmp As String = EmailAddress
             sTEmp = "mailto:" & sTEmp
-            sTEmp = sTEmp & "?subject=" & Subject
-            sTEmp = sTEmp & IIf(Subject = "", "?", "&")
-            sTEmp = sTEmp & "body=" & Body
+            sTEmp = sTEmp & "?subject=" & Uri.EscapeDataString(If(Subject, ""))
+            sTEmp = sTEmp & "&"
+            sTEmp = sTEmp & "body=" & Uri.EscapeDataString(If(Body, "").Replace("%0A", ""))
             Try
                 System.Diagnostics.Process.Start(sTEmp)
             Catch excep As Exception

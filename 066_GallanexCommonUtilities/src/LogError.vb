@@ -239,9 +239,9 @@ Public NotInheritable Class LogError
                 End If
             Catch ex As Exception
                 ' Any failure while building the text, including a Nothing exception reaching
-                ' the line that checks TargetSite, leaves only the current call stack as the
-                ' log entry.
-                sBody = EnhancedStackTrace()
+                ' the line that checks TargetSite, leaves the exception chain and the current
+                ' call stack as the log entry.
+                sBody = "ROUTINE:       " & sRoutine & Environment.NewLine & ExceptionToString(myException) & EnhancedStackTrace()
             End Try
 
 
@@ -273,40 +273,41 @@ Public NotInheritable Class LogError
             End Try
             If LogErrorLevel = 2 Then
 
-                Dim myError As New frmError
-                ' Without a Source the title falls back to a generic caption and the routine
-                ' name is not shown.
-                If myException.Source Is Nothing Then
-                    myError.Text = "Unanticipated Anomaly"
-                    myError.lblHeader.Text = "Unanticipated Anomaly"
-                Else
-                    myError.Text = myException.Source
-                    myError.lblHeader.Text = "Unanticipated anomaly in " & sRoutine
-                End If
-
-                If myException.Message Is Nothing Then
-                    myError.lblMessage1.Text = ""
-                Else
-                    If Not myException.TargetSite Is Nothing Then
-                        myError.lblMessage1.Text = myException.TargetSite.Name
+                Using myError As New frmError
+                    ' Without a Source the title falls back to a generic caption and the routine
+                    ' name is not shown.
+                    If myException.Source Is Nothing Then
+                        myError.Text = "Unanticipated Anomaly"
+                        myError.lblHeader.Text = "Unanticipated Anomaly"
+                    Else
+                        myError.Text = myException.Source
+                        myError.lblHeader.Text = "Unanticipated anomaly in " & sRoutine
                     End If
 
-                    myError.lblMessage2.Text = myException.Message
-                End If
-                If sBody Is Nothing Then
-                    myError.TextBox1.Text = ""
-                Else
-                    myError.TextBox1.Text = sBody
-                End If
-                ' ShowDialog blocks the calling thread until the user closes the error form.
-                myError.ShowDialog()
+                    If myException.Message Is Nothing Then
+                        myError.lblMessage1.Text = ""
+                    Else
+                        If Not myException.TargetSite Is Nothing Then
+                            myError.lblMessage1.Text = myException.TargetSite.Name
+                        End If
 
-                ' A returnValue of "BREAK" from the dialog stops execution in the debugger at
-                ' this point.
-                If myError.returnValue.ToString = "BREAK" Then
-                    Debugger.Break()
-                End If
+                        myError.lblMessage2.Text = myException.Message
+                    End If
+                    If sBody Is Nothing Then
+                        myError.TextBox1.Text = ""
+                    Else
+                        myError.TextBox1.Text = sBody
+                    End If
+                    ' ShowDialog blocks the calling thread until the user closes the error form.
+                    myError.ShowDialog()
 
+                    ' A returnValue of "BREAK" from the dialog stops execution in the debugger at
+                    ' this point.
+                    If myError.returnValue.ToString = "BREAK" Then
+                        Debugger.Break()
+                    End If
+
+                End Using
             End If
 
         Catch ex As Exception
@@ -354,11 +355,11 @@ Public NotInheritable Class LogError
             ' Create the mailto text with the To, Subject and Body 
             Dim MailTo As String = EmailAddress
             MailTo = "mailto:" & MailTo
-            MailTo = MailTo & "?subject=" & Subject
-            ' With a non-empty subject the body is joined as "&body=", for example
-            ' "mailto:x?subject=Crash&body=...".
-            MailTo &= IIf(Subject = "", "?", "&") 'account for Subject = "" in Place of Subject
-            MailTo = MailTo & "body=" & Body
+            ' Subject and body are percent-encoded, for example "mailto:x?subject=Crash&body=...";
+            ' the body's %0A markers are dropped and its own line breaks kept.
+            MailTo = MailTo & "?subject=" & Uri.EscapeDataString(If(Subject, ""))
+            MailTo &= "&"
+            MailTo = MailTo & "body=" & Uri.EscapeDataString(If(Body, "").Replace("%0A", ""))
 
             ' Open the message in the mail program ...
             Try

@@ -49,11 +49,11 @@ Public NotInheritable Class LogError
 #End Region
     ''' <summary>
     ''' The exception's Source fills both the plugin name and the version. It is read before any
-    ''' Try, so a Nothing exception or a Nothing Source throws NullReferenceException to the
-    ''' caller.
+    ''' Try, so a Nothing exception throws NullReferenceException to the caller; a Nothing Source
+    ''' is passed on as is.
     ''' </summary>
     Public Overloads Shared Sub Write(ByVal myException As Exception, ByVal sDescription As String)
-        Write(myException, sDescription, myException.Source.ToString, myException.Source.ToString, "reports@vendor.example", "")
+        Write(myException, sDescription, myException.Source, myException.Source, "reports@vendor.example", "")
     End Sub
     ''' <summary>
     ''' Same as the full overload, with the default sender address and name.
@@ -245,10 +245,10 @@ Public NotInheritable Class LogError
 
 
             Catch ex As Exception
-                ' Reached when building either text throws. The log and dialog then hold only
-                ' the current call stack. sMailBodyRaw keeps whatever it had, which is
-                ' String.Empty if the failure came before its assignment.
-                sMailBody = EnhancedStackTrace()
+                ' Reached when building either text throws. The log, dialog and e-mail then
+                ' hold the exception chain and the current call stack.
+                sMailBody = "ROUTINE:       " & sRoutine & System.Environment.NewLine & ExceptionToString(myException) & EnhancedStackTrace()
+                sMailBodyRaw = sMailBody
 
                 ' myException.TargetSite may be the cause, haven't had much luck fully populating this object as e-mail never seem to arrive...
             End Try
@@ -275,82 +275,81 @@ Public NotInheritable Class LogError
             'START DEBUGGER FORM
             If LogErrorLevel = 3 Then
                 Dim sDate As String
-                Dim formTest As frmError
-                formTest = New frmError
-                If myException.Source Is Nothing Then
-                    formTest.Text = "Unanticipated Anomaly -Gallanex Computing"
-                Else
-                    formTest.Text = "Unanticipated Anomaly -" & myException.Source
-                End If
+                Using formTest As New frmError
+                    If myException.Source Is Nothing Then
+                        formTest.Text = "Unanticipated Anomaly -Gallanex Computing"
+                    Else
+                        formTest.Text = "Unanticipated Anomaly -" & myException.Source
+                    End If
 
-                formTest.txtRoutine.Text = sRoutine & " threw an error!"
-                If myException.TargetSite Is Nothing Then
-                    formTest.txtTarget.Text = ""
-                Else
-                    formTest.txtTarget.Text = myException.TargetSite.Name
-                End If
-                formTest.txtType.Text = myException.GetType().ToString
-                ' When Message is Nothing, txtMessage2 keeps whatever the form set.
-                If myException.Message Is Nothing Then
-                    formTest.txtMessage.Text = ""
-                Else
-                    formTest.txtMessage.Text = myException.Message
-                    formTest.txtMessage2.Text = myException.Message
-                End If
-                If myException.Source Is Nothing Then
-                    formTest.txtSource.Text = ""
-                Else
-                    formTest.txtSource.Text = IIf(myException.Source Is Nothing, "Gallanex Computing", myException.Source)
-                End If
-                If sMailBody Is Nothing Then
-                    formTest.TextBox1.Text = ""
-                Else
-                    formTest.TextBox1.Text = sMailBody
-                End If
-                formTest.ShowDialog()
-                ' ShowDialog blocks until the form closes. returnValue is then compared as
-                ' text: only "BREAK" and "EMAIL" act, and any other value just ends the
-                ' report.
-                If formTest.returnValue.ToString = "BREAK" Then
-                    ' Stops in an attached debugger so the state at the logging call can be
-                    ' inspected.
-                    System.Diagnostics.Debugger.Break()
-                End If
-                If formTest.returnValue.ToString = "EMAIL" Then
-                    Try
-                        ' The stamp is MMddyyyy, a colon, then minutes since midnight,
-                        ' rounded. At 14:05:40 that part is 846 (845.67 rounded). Math.Round
-                        ' sends exact halves to the even number. PadLeft(2) leaves a
-                        ' four-digit year unchanged.
-                        sDate = Now.Month.ToString.PadLeft(2, "0"c) & Now.Day.ToString.PadLeft(2, "0"c) & Now.Year.ToString.PadLeft(2, "0"c) & ":" & Math.Round(DateTime.Now.TimeOfDay.TotalMinutes).ToString
+                    formTest.txtRoutine.Text = sRoutine & " threw an error!"
+                    If myException.TargetSite Is Nothing Then
+                        formTest.txtTarget.Text = ""
+                    Else
+                        formTest.txtTarget.Text = myException.TargetSite.Name
+                    End If
+                    formTest.txtType.Text = myException.GetType().ToString
+                    ' When Message is Nothing, txtMessage2 keeps whatever the form set.
+                    If myException.Message Is Nothing Then
+                        formTest.txtMessage.Text = ""
+                    Else
+                        formTest.txtMessage.Text = myException.Message
+                        formTest.txtMessage2.Text = myException.Message
+                    End If
+                    If myException.Source Is Nothing Then
+                        formTest.txtSource.Text = ""
+                    Else
+                        formTest.txtSource.Text = IIf(myException.Source Is Nothing, "Gallanex Computing", myException.Source)
+                    End If
+                    If sMailBody Is Nothing Then
+                        formTest.TextBox1.Text = ""
+                    Else
+                        formTest.TextBox1.Text = sMailBody
+                    End If
+                    formTest.ShowDialog()
+                    ' ShowDialog blocks until the form closes. returnValue is then compared as
+                    ' text: only "BREAK" and "EMAIL" act, and any other value just ends the
+                    ' report.
+                    If formTest.returnValue.ToString = "BREAK" Then
+                        ' Stops in an attached debugger so the state at the logging call can be
+                        ' inspected.
+                        System.Diagnostics.Debugger.Break()
+                    End If
+                    If formTest.returnValue.ToString = "EMAIL" Then
+                        Try
+                            ' The stamp is MMddyyyy, a colon, then minutes since midnight,
+                            ' rounded. At 14:05:40 that part is 846 (845.67 rounded). Math.Round
+                            ' sends exact halves to the even number. PadLeft(2) leaves a
+                            ' four-digit year unchanged.
+                            sDate = Now.Month.ToString.PadLeft(2, "0"c) & Now.Day.ToString.PadLeft(2, "0"c) & Now.Year.ToString.PadLeft(2, "0"c) & ":" & Math.Round(DateTime.Now.TimeOfDay.TotalMinutes).ToString
 
-                        sMailBodyRaw = sMailBodyRaw + sMailBodyRaw
-                        ' After this and the block below, the email order is FROM, EMAIL,
-                        ' contact email, contact phone, then the report. The contact fields
-                        ' are taken from frmError as typed, without encoding.
-                        sMailBodyRaw = "email:       " & formTest.txtContactEmail.Text & System.Environment.NewLine & _
-                        "%0Aphone:        " & formTest.txtContactPhome.Text & System.Environment.NewLine & _
-                        System.Environment.NewLine & _
-                        "%0A" & sMailBodyRaw
+                            ' After this and the block below, the email order is FROM, EMAIL,
+                            ' contact email, contact phone, then the report. The contact fields
+                            ' are taken from frmError as typed, without encoding.
+                            sMailBodyRaw = "email:       " & formTest.txtContactEmail.Text & System.Environment.NewLine & _
+                            "%0Aphone:        " & formTest.txtContactPhome.Text & System.Environment.NewLine & _
+                            System.Environment.NewLine & _
+                            "%0A" & sMailBodyRaw
 
-                        sMailTo = "errors@vendor.example"
-                        ' If Source is Nothing the subject ends in " - ", since & treats
-                        ' Nothing as an empty string.
-                        sMailSubject = sDate & " - " & myException.Source
+                            sMailTo = "errors@vendor.example"
+                            ' If Source is Nothing the subject ends in " - ", since & treats
+                            ' Nothing as an empty string.
+                            sMailSubject = sDate & " - " & myException.Source
 
-                        sMailBodyRaw = "FROM:          " & sFromFullName & System.Environment.NewLine & _
-                        "%0AEMAIL:         " & sEmailFromAddress & System.Environment.NewLine & _
-                        "%0A" & sMailBodyRaw
+                            sMailBodyRaw = "FROM:          " & sFromFullName & System.Environment.NewLine & _
+                            "%0AEMAIL:         " & sEmailFromAddress & System.Environment.NewLine & _
+                            "%0A" & sMailBodyRaw
 
 
-                        ' OpenEmail signals its own failures by returning False rather than
-                        ' throwing, so the handler below sees only exceptions from building
-                        ' the message.
-                        OpenEmail(sMailTo, sMailSubject, sMailBodyRaw)
-                    Catch ex As Exception
-                        System.Windows.Forms.MessageBox.Show("Email failed to send:" & System.Environment.NewLine & System.Environment.NewLine & ex.Message, "Gallanex", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
-                    End Try
-                End If
+                            ' OpenEmail signals its own failures by returning False rather than
+                            ' throwing, so the handler below sees only exceptions from building
+                            ' the message.
+                            OpenEmail(sMailTo, sMailSubject, sMailBodyRaw)
+                        Catch ex As Exception
+                            System.Windows.Forms.MessageBox.Show("Email failed to send:" & System.Environment.NewLine & System.Environment.NewLine & ex.Message, "Gallanex", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                        End Try
+                    End If
+                End Using
             Else
                 'do nothing
             End If
@@ -389,12 +388,12 @@ Public NotInheritable Class LogError
             Dim strWebMailTo As String
 
             strWebMailTo = EmailAddress
-            ' The result has the form "mailto:address?subject=S&body=B". Subject and body go
-            ' in verbatim; the only encoding is the "%0A" markers the caller added.
+            ' The result has the form "mailto:address?subject=S&body=B". Subject and body are
+            ' percent-encoded; the body's "%0A" markers are dropped and its own line breaks kept.
             strWebMailTo = "mailto:" & strWebMailTo
-            strWebMailTo = strWebMailTo & "?subject=" & Subject
-            strWebMailTo = strWebMailTo & IIf(Subject = "", "?", "&")
-            strWebMailTo = strWebMailTo & "body=" & Body
+            strWebMailTo = strWebMailTo & "?subject=" & Uri.EscapeDataString(If(Subject, ""))
+            strWebMailTo = strWebMailTo & "&"
+            strWebMailTo = strWebMailTo & "body=" & Uri.EscapeDataString(If(Body, "").Replace("%0A", ""))
             Try
 
                 ' Process.Start hands the URI to the shell, which opens the program registered
