@@ -34,6 +34,14 @@ Public Class Numbers
             End Set
         End Property
 
+        Private Shared Function SecureFraction() As Single
+            Dim Bytes(3) As Byte
+            Using Rng As System.Security.Cryptography.RandomNumberGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
+                Rng.GetBytes(Bytes)
+            End Using
+            Return CSng((BitConverter.ToUInt32(Bytes, 0) And &HFFFFFFUI) / 16777216.0)
+        End Function
+
         Public Function Generate() As String
 
             Try
@@ -50,7 +58,7 @@ Public Class Numbers
                 ' A Key_Chars of zero or less skips the loop and returns an empty string.
                 For i = 1 To Key_Chars
                     Randomize()
-                    RandomFraction = Rnd()
+                    RandomFraction = SecureFraction()
                     ' Starting at -1 makes each While below run at least once.
                     RandomPosition = -1
 

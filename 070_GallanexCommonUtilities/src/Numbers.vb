@@ -144,6 +144,14 @@ Public Class Numbers
         End Property
 
 
+        Private Shared Function SecureFraction() As Single
+            Dim Bytes(3) As Byte
+            Using Rng As System.Security.Cryptography.RandomNumberGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
+                Rng.GetBytes(Bytes)
+            End Using
+            Return CSng((BitConverter.ToUInt32(Bytes, 0) And &HFFFFFFUI) / 16777216.0)
+        End Function
+
         ' This function is responsible for generating the
         ' random keys based on the KeyChars value.
         Public Function Generate() As String
@@ -168,7 +176,7 @@ Public Class Numbers
 
                     ' Reseed the randomization scheme.
                     Randomize()
-                    RandDouble = Rnd()
+                    RandDouble = SecureFraction()
                     RandNum = -1
 
                     ' Now decide whether to use a number or a character for the
