@@ -103,7 +103,11 @@ Public Class Security
         ReDim plainTextBytes(cipherTextBytes.Length)
 
         Dim decryptedByteCount As Integer
-        decryptedByteCount = cryptoStream.Read(plainTextBytes, 0, plainTextBytes.Length)
+        Dim bytesRead As Integer
+        Do
+            bytesRead = cryptoStream.Read(plainTextBytes, decryptedByteCount, plainTextBytes.Length - decryptedByteCount)
+            decryptedByteCount += bytesRead
+        Loop While bytesRead > 0
 
         memoryStream.Close()
         cryptoStream.Close()

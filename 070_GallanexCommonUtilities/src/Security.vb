@@ -92,7 +92,12 @@ Public Class Security
         Dim memoryStream As New MemoryStream(cipherTextBytes)
         Dim cryptoStream As New CryptoStream(memoryStream, decryptor, CryptoStreamMode.Read)
         Dim plainTextBytes As Byte() = New Byte(cipherTextBytes.Length) {}
-        Dim decryptedByteCount As Integer = cryptoStream.Read(plainTextBytes, 0, plainTextBytes.Length)
+        Dim decryptedByteCount As Integer
+        Dim bytesRead As Integer
+        Do
+            bytesRead = cryptoStream.Read(plainTextBytes, decryptedByteCount, plainTextBytes.Length - decryptedByteCount)
+            decryptedByteCount += bytesRead
+        Loop While bytesRead > 0
         memoryStream.Close()
         cryptoStream.Close()
         Dim plainText As String = Encoding.UTF8.GetString(plainTextBytes, 0, decryptedByteCount)
