@@ -47,6 +47,8 @@ Public Class Strings
                         cFields.Add(New MySection(CurrFieldValue))
                         CurrFieldValue = ""
                         Count += 1
+                    Else
+                        CurrFieldValue &= CurrentChar
                     End If
                 Case Else
                     CurrFieldValue &= CurrentChar
@@ -107,6 +109,7 @@ Public Class Strings
         CleanNumber = CleanNumber.Replace("-", "")
         CleanNumber = CleanNumber.Replace(" ", "")
         Dim NewLen As Integer = CleanNumber.Length
+        If NewLen = 0 Then Return dog
 
         Dim OutputNub As String
         Dim l As Integer

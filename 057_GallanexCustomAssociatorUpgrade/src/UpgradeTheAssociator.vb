@@ -228,6 +228,8 @@ Public Class UpgradeTheAssociator
                         MyCollection.Add(New MySection(CurrentString))
                         CurrentString = ""
                         ArrayCount += 1
+                    Else
+                        CurrentString = CurrentString & MyCharacter
                     End If
 
                 Case Else

@@ -29,12 +29,14 @@ Public Class Strings
                         QualifierFound = True
                     End If
                 ' A delimiter ends a section only outside qualifiers. For `a,"b,c",d` with "," and
-                ' `"` the sections are a, bc and d.
+                ' `"` the sections are a, b,c and d.
                 Case Delimiter
                     If QualifierFound Then
                         Section.Add(New MySection(sCurrentSection))
                         sCurrentSection = ""
                         SectionCount = SectionCount + 1
+                    Else
+                        sCurrentSection = sCurrentSection & cCharacter
                     End If
                 Case Else
                     sCurrentSection = sCurrentSection & cCharacter
@@ -98,6 +100,7 @@ Public Class Strings
         Goat = Goat.Replace(" ", "")
 
         Dim Goatlength As Integer = Goat.Length
+        If Goatlength = 0 Then Return dog
         Dim lastpos As Integer
         Dim curchar As String
 

@@ -52,4 +52,11 @@ Public Class UtilitiesMendsTests
             Assert.Equal(5, thumb.Height)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SplitDelimitedLine_keeps_a_delimiter_inside_a_qualified_field()
+        Dim parts = Strings.SplitDelimitedLine("a,""b,c"",d", ",", """")
+        Assert.Equal(3, parts.Count)
+        Assert.Equal("b,c", CType(parts(2), MySection).Section)
+    End Sub
 End Class
