@@ -49,7 +49,7 @@ Public Class ActDiag
                 TmpProcInfo.WindowStyle = ProcessWindowStyle.Normal
                 TmpProcInfo.UseShellExecute = True
                 TmpProcess = Process.Start(TmpProcInfo)
-                System.Threading.Thread.Sleep(1000)
+                If TmpProcess IsNot Nothing Then TmpProcess.WaitForExit()
                 If (MessageBox.Show(Gallanex.Common.UI.Culture.Resources.UIStrings.Rebuild_OLEDB_objects_complete & vbCr & vbCr & Gallanex.Common.UI.Culture.Resources.UIStrings.Restart_now, "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes) Then
                     Dim startPath As String = System.Windows.Forms.Application.StartupPath & "\Plugins\Gallanex.Common.RestartACT.v12.exe"
                     If System.IO.File.Exists(startPath) Then

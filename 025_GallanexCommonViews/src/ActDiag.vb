@@ -50,9 +50,8 @@ Public Class ActDiag
                 sInfo.UseShellExecute = True
                 p = Process.Start(sInfo)
 
-                ' The script is not awaited, so the restart prompt appears after a fixed five
-                ' seconds whatever the script's state.
-                Threading.Thread.Sleep(5000)
+                ' The restart prompt appears once the script has finished.
+                If p IsNot Nothing Then p.WaitForExit()
 
                 If MessageBox.Show("Rebuild complete. Act! needs to be restarted after running script." + vbCr + vbCr + _
                                 "Restart now?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
