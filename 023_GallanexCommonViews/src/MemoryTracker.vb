@@ -203,11 +203,11 @@ Public Class MemoryTracker
 
         ' The first reading becomes the baseline, and every later reading is scaled so that
         ' the baseline shows as 90. With a 100 MB baseline, a working set of 150 MB gives 135,
-        ' which Value clamps to Maximum (100 by default). The lookup takes the first process
-        ' whose name matches the entry assembly.
-        If BaseLineMemoryUsage = 0 Then BaseLineMemoryUsage = System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64
+        ' which Value clamps to Maximum (100 by default). Readings come from the current
+        ' process, and the baseline is kept in kilobytes.
+        If BaseLineMemoryUsage = 0 Then BaseLineMemoryUsage = CInt(System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 \ 1024)
         ' The quotient is a Double and rounds to an Integer when it is assigned.
-        Value = (((System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64) / BaseLineMemoryUsage) * 90)
+        Value = (((System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 / 1024) / BaseLineMemoryUsage) * 90)
 
         ' One sample is kept for each 2 pixels of width, so a 200-pixel control holds 100
         ' samples. Once the list is full, every entry shifts down one slot and the newest
@@ -258,11 +258,12 @@ Public Class MemoryTracker
             MyBase.OnPaintBackground(pevent)
 
             Dim bkgColor As Color = Color.FromArgb(64, Color.White)
-            Dim cBrush1 As New SolidBrush(bkgColor)
+            Using cBrush1 As New SolidBrush(bkgColor)
 
-            'Clear background
-            Dim rct As New System.Drawing.Rectangle(0, CInt(((mMaximum - mUpper) / (mMaximum - mMinimum)) * Me.Height), Me.Width, CInt((mUpper - mLower) / (mMaximum - mMinimum) * (Me.Height)))
-            pevent.Graphics.FillRectangle(cBrush1, rct)
+                'Clear background
+                Dim rct As New System.Drawing.Rectangle(0, CInt(((mMaximum - mUpper) / (mMaximum - mMinimum)) * Me.Height), Me.Width, CInt((mUpper - mLower) / (mMaximum - mMinimum) * (Me.Height)))
+                pevent.Graphics.FillRectangle(cBrush1, rct)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OnPaintBackground")
         End Try

@@ -210,11 +210,11 @@ Public Class MemoryTracker
             mover += 2
         End If
         ' The baseline is captured only on the first call, while it is still zero. It uses the
-        ' first process that matches the name.
-        If BaseLineMemoryUsage = 0 Then BaseLineMemoryUsage = System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64
+        ' current process, in kilobytes.
+        If BaseLineMemoryUsage = 0 Then BaseLineMemoryUsage = CInt(System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 \ 1024)
         ' The baseline level plots at 90, and the Value setter clamps to Maximum. Example:
         ' baseline 200 MB and 220 MB now gives 99; 240 MB gives 108, which is drawn at 100.
-        Value = 90 * (System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64 / BaseLineMemoryUsage)
+        Value = 90 * ((System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 / 1024) / BaseLineMemoryUsage)
         ' Each sample takes 2 pixels, so a 200-pixel-wide control holds 100 samples. Once full,
         ' the oldest sample is shifted out and the newest goes last.
         If values.Count < Width / 2 Then
@@ -266,7 +266,7 @@ Public Class MemoryTracker
             ' A white fill with alpha 64 over the dark background gives a faint band.
             Dim LightBlue As Color = Color.FromArgb(64, Color.White)
 
-            Dim semiLightBlue As New SolidBrush(LightBlue)
+            Using semiLightBlue As New SolidBrush(LightBlue)
 
             ' The band's top is at (Maximum - UpperRange) / (Maximum - Minimum) * Height. With the
             ' defaults and a height of 100, it spans y = 25 to 75.
@@ -277,6 +277,7 @@ Public Class MemoryTracker
 
 
             pevent.Graphics.FillRectangle(semiLightBlue, backgroundPart)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OnPaintBackground")
         End Try

@@ -275,11 +275,11 @@ Public Class MemoryTracker
             mover = mover + intDivision
         End If
         If BaseLineMemoryUsage = 0 Then
-            BaseLineMemoryUsage = System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64
+            BaseLineMemoryUsage = CInt(System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 \ 1024)
         End If
         ' The baseline maps to 90. A working set 1.5 times the baseline gives 135, which the Value
         ' setter clamps to Maximum (100 by default).
-        Value = System.Convert.ToDouble(System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64) / (BaseLineMemoryUsage) * 90
+        Value = System.Convert.ToDouble(System.Diagnostics.Process.GetCurrentProcess().WorkingSet64 / 1024) / (BaseLineMemoryUsage) * 90
 
         ' The buffer grows until it spans the width, so 200 pixels hold 100 samples. After that,
         ' samples shift left and the newest overwrites the last slot.
@@ -331,11 +331,12 @@ Public Class MemoryTracker
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         Try
             MyBase.OnPaintBackground(pevent)
-            Dim tempSolidBrush As SolidBrush = New SolidBrush(Color.FromArgb(64, Color.White))
-            ' Shades the band between LowerRange and UpperRange. With the defaults and a height of
-            ' 100, the band's top is 25 and its height is 50.
-            Dim rect As Rectangle = New Rectangle(0, (Maximum - UpperRange) / (Maximum - Minimum) * Height, Width, (UpperRange - LowerRange) / (Maximum - Minimum) * Height)
-            pevent.Graphics.FillRectangle(tempSolidBrush, rect)
+            Using tempSolidBrush As SolidBrush = New SolidBrush(Color.FromArgb(64, Color.White))
+                ' Shades the band between LowerRange and UpperRange. With the defaults and a height of
+                ' 100, the band's top is 25 and its height is 50.
+                Dim rect As Rectangle = New Rectangle(0, (Maximum - UpperRange) / (Maximum - Minimum) * Height, Width, (UpperRange - LowerRange) / (Maximum - Minimum) * Height)
+                pevent.Graphics.FillRectangle(tempSolidBrush, rect)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OnPaintBackground")
         End Try
