@@ -74,7 +74,6 @@ Public Class TimeLine_GroupByForm
             ' The TimeLine is only changed on OK; Cancel leaves its groups and options as they
             ' were.
             If MyBase.DialogResult = Windows.Forms.DialogResult.OK Then
-                timeLine.Groups.Clear()
                 CreateGroups(timeLine)
             End If
 
@@ -156,10 +155,12 @@ Public Class TimeLine_GroupByForm
             timeLine.ShowLastGroupAsRowHeader = chkRowHeader.Checked
 
             ' The groups are added after GroupMode and ShowLastGroupAsRowHeader are set.
+            timeLine.Groups.Clear()
             timeLine.Groups.AddRange(groups)
 
         Catch ex As Exception
             LogError.Write(ex, "CreateGroups")
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End Try
     End Sub
 

@@ -66,9 +66,6 @@ Public Class TimeLine_GroupByForm
             ShowDialog()
 
             If Me.DialogResult = System.Windows.Forms.DialogResult.OK Then
-                ' Groups are cleared before being rebuilt, so the timeline ends with exactly the
-                ' levels chosen in the dialog.
-                timeLine.Groups.Clear()
                 CreateGroups(timeLine)
             End If
 
@@ -145,10 +142,14 @@ Public Class TimeLine_GroupByForm
 
             timeLine.ShowLastGroupAsRowHeader = chkRowHeader.Checked
 
+            ' Groups are cleared just before being rebuilt, so the timeline ends with exactly the
+            ' levels chosen in the dialog.
+            timeLine.Groups.Clear()
             timeLine.Groups.AddRange(groups)
 
         Catch ex As Exception
             LogError.Write(ex, "CreateGroups")
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Try
     End Sub
 
