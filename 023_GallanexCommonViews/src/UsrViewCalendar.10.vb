@@ -365,17 +365,18 @@ Partial Public Class UsrViewCalendar
     ''' </summary>
     Private Sub GridEX_DateRange_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            ' Unlike the Click handler, the key is compared as stored, without uppercasing.
-            Dim key As Object = GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key
+            ' As in the Click handler, the key is uppercased before it is compared, and both the
+            ' Key values and the labels match.
+            Dim key As Object = GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.toupper
             If key = "TODAY" Then
                 GoToToday()
-            ElseIf key = "DAY" Then
+            ElseIf key = "DAY" OrElse key = "DAY VIEW" Then
                 setScheduleMode(ScheduleMode.DayView, False)
-            ElseIf key = "WORKWEEK" Then
+            ElseIf key = "WORKWEEK" OrElse key = "WORK WEEK VIEW" Then
                 setScheduleMode(ScheduleMode.WorkWeek, False)
-            ElseIf key = "WEEK" Then
+            ElseIf key = "WEEK" OrElse key = "WEEK VIEW" Then
                 setScheduleMode(ScheduleMode.WeekView, False)
-            ElseIf key = "MONTH" Then
+            ElseIf key = "MONTH" OrElse key = "MONTH VIEW" Then
                 setScheduleMode(ScheduleMode.MonthView, False)
             End If
         Catch ex As Exception
@@ -416,12 +417,13 @@ Partial Public Class UsrViewCalendar
             For Each DataRowDateRange As DataRow In Me.oDSDateRange.Tables("Rules").Rows
                 Me.AryDatesRange.Add(GridExFunctions.GridExBase(Me.GridEX_DateRange, DataRowDateRange, 0, "Column2", Nothing))
             Next
-            ' The handler is attached before the grid is bound.
-            Call addhandlerGridEX_DateRange()
             ' Binding happens only while the grid has no data source. On later calls the grid
             ' stays bound to the list from the first call, and the new AryDatesRange is not bound
             ' here.
             If Me.GridEX_DateRange.DataSource Is Nothing Then Me.GridEX_DateRange.SetDataBinding(Me.AryDatesRange, "")
+            ' The handler is attached after the grid is bound, so the first row the binding
+            ' selects does not switch the view.
+            Call addhandlerGridEX_DateRange()
         Catch ex As Exception
             LogError.Write(ex, "BindDateRange")
         End Try

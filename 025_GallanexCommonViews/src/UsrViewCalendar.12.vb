@@ -301,18 +301,18 @@ Partial Public Class UsrViewCalendar
     End Sub
     Private Sub GridEX_DateRange_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            ' Unlike the Click handler, this does not upper-case the key before comparing. TODAY
-            ' is handled only here, not on Click.
-            Dim strText As Object = Me.GridEX_DateRange.SelectedItems(0).GetRow().DataRow.key
+            ' As in the Click handler, the key is upper-cased before comparing, and both the short
+            ' key and the display text form are accepted. TODAY is handled only here, not on Click.
+            Dim strText As Object = Me.GridEX_DateRange.SelectedItems(0).GetRow().DataRow.key.toupper
             If strText = "TODAY" Then
                 Me.GoToToday()
-            ElseIf strText = "DAY" Then
+            ElseIf strText = "DAY" OrElse strText = "DAY VIEW" Then
                 setScheduleMode(ScheduleMode.DayView, False)
-            ElseIf strText = "WORKWEEK" Then
+            ElseIf strText = "WORKWEEK" OrElse strText = "WORK WEEK VIEW" Then
                 setScheduleMode(ScheduleMode.WorkWeek, False)
-            ElseIf strText = "WEEK" Then
+            ElseIf strText = "WEEK" OrElse strText = "WEEK VIEW" Then
                 setScheduleMode(ScheduleMode.WeekView, False)
-            ElseIf strText = "MONTH" Then
+            ElseIf strText = "MONTH" OrElse strText = "MONTH VIEW" Then
                 setScheduleMode(ScheduleMode.MonthView, False)
             End If
         Catch ex As Exception
@@ -361,10 +361,12 @@ Partial Public Class UsrViewCalendar
                 AryDatesRange.Add(GridExBase(Me.GridEX_DateRange, r, 0, "Column2", Nothing))
 
             Next
-            Me.addhandlerGridEX_DateRange()
             If Me.GridEX_DateRange.DataSource Is Nothing Then
                 Me.GridEX_DateRange.SetDataBinding(Me.AryDatesRange, "")
             End If
+            ' The handler is attached after the grid is bound, so the first row the binding
+            ' selects does not switch the view.
+            Me.addhandlerGridEX_DateRange()
 
         Catch ex As Exception
             LogError.Write(ex, "BindDateRange")
