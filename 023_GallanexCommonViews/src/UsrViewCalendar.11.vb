@@ -297,6 +297,11 @@ Partial Public Class UsrViewCalendar
             ScheduleDayView.SetDateBackColor(Date.Today, Color.LightYellow)
             Schedule1.HighlightCurrentTime = Janus.Windows.Schedule.TriState.True
 
+            ' Conditions are cleared first, so rebinding replaces the schedule colours rather
+            ' than adding to them.
+            Schedule1.FormatConditions.Clear()
+            ScheduleDayView.FormatConditions.Clear()
+
             ' Exit Sub leaves the whole method, so with no fields the invitation, private and
             ' cleared conditions are skipped too. Today's colour and current-time highlight are
             ' set before this check.
@@ -399,7 +404,7 @@ Partial Public Class UsrViewCalendar
                 Dim ConditionOperator As Janus.Windows.Schedule.ConditionOperator = Janus.Windows.Schedule.ConditionOperator.Equal
 
                 ScheduleFormatCondition = New ScheduleFormatCondition(Schedule1.Fields.Item("InvitationStatus"), ConditionOperator, "Accepted")
-                ScheduleFormatConditionDayView = New ScheduleFormatCondition(Schedule1.Fields.Item("InvitationStatus"), ConditionOperator, "Accepted")
+                ScheduleFormatConditionDayView = New ScheduleFormatCondition(ScheduleDayView.Fields.Item("InvitationStatus"), ConditionOperator, "Accepted")
                 ScheduleFilterCondition = New ScheduleFilterCondition(Schedule1.Fields.Item("InvitationStatus"), ConditionOperator, "Accepted")
 
                 ScheduleFormatCondition.FormatStyle = New ScheduleFormatStyle
@@ -417,8 +422,6 @@ Partial Public Class UsrViewCalendar
                 End If
 
                 ScheduleFormatCondition.FilterCondition = ScheduleFilterCondition
-                ' One filter condition object is shared by the month and day-view conditions.
-                ScheduleFormatConditionDayView.FilterCondition = ScheduleFilterCondition
 
                 Schedule1.FormatConditions.Add(ScheduleFormatCondition)
                 ScheduleDayView.FormatConditions.Add(ScheduleFormatConditionDayView)
@@ -473,7 +476,7 @@ Partial Public Class UsrViewCalendar
 
                 ' BeginsWith "TRUE" matches any isCleared text starting with TRUE.
                 Dim ScheduleFormatCondition As ScheduleFormatCondition = New ScheduleFormatCondition(Schedule1.Fields.Item("isCleared"), Janus.Windows.Schedule.ConditionOperator.BeginsWith, "TRUE")
-                Dim ScheduleFormatConditionDayView As ScheduleFormatCondition = New ScheduleFormatCondition(Schedule1.Fields.Item("isCleared"), Janus.Windows.Schedule.ConditionOperator.BeginsWith, "TRUE")
+                Dim ScheduleFormatConditionDayView As ScheduleFormatCondition = New ScheduleFormatCondition(ScheduleDayView.Fields.Item("isCleared"), Janus.Windows.Schedule.ConditionOperator.BeginsWith, "TRUE")
 
                 ScheduleFormatCondition.FormatStyle = New ScheduleFormatStyle
                 ScheduleFormatConditionDayView.FormatStyle = New ScheduleFormatStyle

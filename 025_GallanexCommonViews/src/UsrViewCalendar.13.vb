@@ -415,7 +415,7 @@ Partial Public Class UsrViewCalendar
                 Dim objTmpClearingFilterOperator As Janus.Windows.Schedule.ConditionOperator
                 objTmpClearingFilterOperator = 0
                 Condition = New ScheduleFormatCondition(Schedule1.Fields("InvitationStatus"), objTmpClearingFilterOperator, "Accepted")
-                Condition1 = New ScheduleFormatCondition(Schedule1.Fields("InvitationStatus"), objTmpClearingFilterOperator, "Accepted")
+                Condition1 = New ScheduleFormatCondition(Me.ScheduleDayView.Fields("InvitationStatus"), objTmpClearingFilterOperator, "Accepted")
 
                 Condition2 = New ScheduleFilterCondition(Schedule1.Fields("InvitationStatus"), objTmpClearingFilterOperator, "Accepted")
 
@@ -435,8 +435,6 @@ Partial Public Class UsrViewCalendar
 
 
                 Condition.FilterCondition = Condition2
-                ' Both views share one filter condition object.
-                Condition1.FilterCondition = Condition2
                 Me.Schedule1.FormatConditions.Add(Condition)
                 Me.ScheduleDayView.FormatConditions.Add(Condition1)
 
@@ -504,7 +502,7 @@ Partial Public Class UsrViewCalendar
 
             If PreferencesCVP.GetValue("Calendar.Show.Cleared") = "TRUE" Then
                 Dim ConditionEntrega As New ScheduleFormatCondition(Schedule1.Fields("isCleared"), Janus.Windows.Schedule.ConditionOperator.Equal, "TRUE")
-                Dim ConditionEntrega1 As New ScheduleFormatCondition(Schedule1.Fields("isCleared"), Janus.Windows.Schedule.ConditionOperator.Equal, "TRUE")
+                Dim ConditionEntrega1 As New ScheduleFormatCondition(Me.ScheduleDayView.Fields("isCleared"), Janus.Windows.Schedule.ConditionOperator.Equal, "TRUE")
 
                 ConditionEntrega.FormatStyle = New ScheduleFormatStyle()
                 ConditionEntrega1.FormatStyle = New ScheduleFormatStyle()
