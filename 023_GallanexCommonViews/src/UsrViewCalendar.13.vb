@@ -32,9 +32,9 @@ Partial Public Class UsrViewCalendar
 
     ''' <summary>
     ''' Applies either the theme colours or the neutral ThemeOff colours to the six filter grids,
-    ''' the header panel and eighteen toolbar buttons, then reloads the task list and calendar. The
-    ''' empty Catch swallows an exception from any step, leaving the controls partly coloured and
-    ''' the calendar not refreshed.
+    ''' the header panel and eighteen toolbar buttons, then reloads the task list and calendar. An
+    ''' exception from any step is logged, leaving the controls partly coloured and the calendar
+    ''' not refreshed.
     ''' </summary>
     Private Sub SetTheme()
         Try
@@ -276,7 +276,7 @@ Partial Public Class UsrViewCalendar
             Me.RefreshCalendar()
 
         Catch ex As Exception
-
+            LogError.Write(ex, "usrViewCalendar:SetTheme")
         End Try
     End Sub
 
@@ -315,7 +315,7 @@ Partial Public Class UsrViewCalendar
                 PreferencesCVP.SetValue("Calendar.Color.UseACTColors", "FALSE")
             End If
         Catch ex As Exception
-            ' A failure on one key stops the remaining defaults from being set. Unlike in
+            ' A failure on one key stops the remaining defaults from being set. As in
             ' SetTheme, the error is logged here rather than discarded.
             LogError.Write(ex, "usrViewCalendar:SetDefaultPreferences")
         End Try
