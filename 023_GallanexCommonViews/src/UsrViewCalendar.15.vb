@@ -108,6 +108,8 @@ Partial Public Class UsrViewCalendar
 
             Else
                 mnuSetDayColor.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuColorCurrent.Visible = Janus.Windows.UI.InheritableBoolean.True
+                mnuColorCurrent1.Visible = Janus.Windows.UI.InheritableBoolean.True
                 ' Errors while working out the parent and series state are only logged. The menu
                 ' is still shown and the colour pickers below are still reset.
                 Try
@@ -150,7 +152,7 @@ Partial Public Class UsrViewCalendar
             End If
 
             Dim uiForecolorPicker As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent.GetUIColorPicker
-            Dim uiBackColorPicker As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent.GetUIColorPicker
+            Dim uiBackColorPicker As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent1.GetUIColorPicker
             uiForecolorPicker.SelectedColor = System.Drawing.Color.White
             uiBackColorPicker.SelectedColor = System.Drawing.Color.White
 

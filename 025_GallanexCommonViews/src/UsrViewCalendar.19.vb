@@ -112,6 +112,8 @@ Partial Public Class UsrViewCalendar
                 mnuSetDayColor.Enabled = Janus.Windows.UI.InheritableBoolean.True
             Else
                 mnuSetDayColor.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuColorCurrent.Visible = Janus.Windows.UI.InheritableBoolean.True
+                mnuColorCurrent1.Visible = Janus.Windows.UI.InheritableBoolean.True
                 Try
                     ' Contact, Google event and custom sub-entity appointments skip this block.
                     ' Their series and parent items keep whatever state the previous popup left.
@@ -160,7 +162,7 @@ Partial Public Class UsrViewCalendar
 
             End If
             ColorPicker = mnuColorCurrent.GetUIColorPicker()
-            ColorPicker1 = mnuColorCurrent.GetUIColorPicker()
+            ColorPicker1 = mnuColorCurrent1.GetUIColorPicker()
 
             ' The picker is reset to white on every popup, so no previous choice shows as
             ' selected.
