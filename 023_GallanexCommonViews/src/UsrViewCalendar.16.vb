@@ -189,10 +189,10 @@ Partial Public Class UsrViewCalendar
             ' The layout file name ends with the current schedule view name, so each view
             ' keeps its own saved layout.
             PanelFunctions.PanelSaveLayouts(PreferencesCVP.xmlFileNamePanelLayout & "." & Schedule1.View.ToString, UiPanelManager1)
+            MessageBox.Show("The panels and toolbars have been reset to the default positions.", "Gallanex.UI.Impact.v12", MessageBoxButtons.OK)
         Catch ex As Exception
             Common.Utilities.LogError.Write(ex, "ResetPanels")
         End Try
-        MessageBox.Show("The panels and toolbars have been reset to the default positions.", "Gallanex.UI.Impact.v12", MessageBoxButtons.OK)
     End Sub
 
     Private Sub AttachToContacts()

@@ -229,12 +229,10 @@ Partial Public Class UsrViewCalendar
             ' The layout is saved under a name that ends with the current schedule view, such as
             ' ".Day", so each view keeps its own panel layout.
             Gallanex.Common.GridEx.PanelFunctions.PanelSaveLayouts(PreferencesCVP.xmlFileNamePanelLayout & "." & Schedule1.View.ToString, UiPanelManager1)
+            MessageBox.Show("The panels and toolbars have been reset to the default positions.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK)
         Catch ex As Exception
             LogError.Write(ex, "ResetPanels")
         End Try
-        ' This message is outside the Try, so it is shown even when the reset failed and the error
-        ' was only logged.
-        MessageBox.Show("The panels and toolbars have been reset to the default positions.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK)
     End Sub
 
 #End Region
