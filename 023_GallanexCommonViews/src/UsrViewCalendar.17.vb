@@ -260,9 +260,9 @@ Partial Public Class UsrViewCalendar
     Private Sub OpenSelectMultiples()
         Try
             Dim frm As New frmSelectMultiplesCVP
-            ' Show is modeless, so the refresh below runs at once, before any choice is made in
-            ' the form.
-            frm.Show()
+            ' ShowDialog is modal, so the refresh below runs after the choices are made in the
+            ' form.
+            frm.ShowDialog()
             RefreshCalendar()
         Catch ex As Exception
             LogError.Write(ex, "OpenSelectMultiples")

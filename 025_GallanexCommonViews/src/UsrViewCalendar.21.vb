@@ -430,9 +430,8 @@ Partial Public Class UsrViewCalendar
         Try
 
             Dim selector As New frmSelectMultiplesCVP
-            ' The form opens non-modally, so the refresh below runs at once, not after a selection
-            ' is made.
-            selector.Show()
+            ' The form opens modally, so the refresh below runs after the selection is made.
+            selector.ShowDialog()
             RefreshCalendar()
         Catch ex As System.Exception
             LogError.Write(ex, "OpenSelectMultiples")
