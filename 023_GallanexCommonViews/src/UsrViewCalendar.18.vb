@@ -165,8 +165,8 @@ Partial Public Class UsrViewCalendar
                         Gallanex.Common.Classes.Activities.PopulateActivityRowGridEx(Me.HostApplication, Me.HostFramework, oRow, oActivity, False, Me.usrGridExSchedule.GridEXTasks, String.Empty, True, oCustomSubEntityProjectAttachedTo, Me.EntityManagerProject, oCustomSubEntityExtended, Me.EntityManagerExtended, Me.RTFTextBox, HourFormat, False, False)
 
                         ' The first company and group are used when present, otherwise
-                        ' Nothing. The contact is always the first entry in ActivityContacts,
-                        ' so the activity needs at least one contact.
+                        ' Nothing. The contact is the first entry in ActivityContacts when
+                        ' present, otherwise Nothing.
                         Dim oContact As Contact = Nothing
                         Dim oCompany As Act.Framework.Companies.Company = Nothing
                         Dim oGroup As Act.Framework.Groups.Group = Nothing
@@ -175,7 +175,9 @@ Partial Public Class UsrViewCalendar
                         Dim oGroupList As Act.Framework.Groups.GroupList = oActivity.GetGroups()
 
                         'Contacts
-                        oContact = Gallanex.Common.Classes.Activities.GetCurrentContact(Me.HostApplication, Me.HostFramework, oActivity.ActivityContacts(0).Key.ToString, False)
+                        If oActivity.ActivityContacts.Count > 0 Then
+                            oContact = Gallanex.Common.Classes.Activities.GetCurrentContact(Me.HostApplication, Me.HostFramework, oActivity.ActivityContacts(0).Key.ToString, False)
+                        End If
 
                         If oCompanyList.Count > 0 Then
                             oCompany = oCompanyList.Item(0)
@@ -207,13 +209,14 @@ Partial Public Class UsrViewCalendar
                         ' The dialog is modal, so each activity's dialog must close before the
                         ' next appointment is processed.
                         oDialogPrintEntity.ShowDialog()
+                        oDialogPrintEntity.Dispose()
 
                     End If
 
                 Next
 
-                ' The progress form is closed only when the loop finishes. On an exception,
-                ' the outer catch logs and returns.
+                ' The progress form is closed when the loop finishes. On an exception,
+                ' the outer catch closes it, restores the cursor and logs.
                 If Not Me.oProgressBar Is Nothing Then
                     Me.oProgressBar.Close()
                 End If
@@ -223,6 +226,12 @@ Partial Public Class UsrViewCalendar
             End If
 
         Catch ex As Exception
+            If Not Me.oProgressBar Is Nothing Then
+                Me.oProgressBar.Close()
+            End If
+            If Not oCursor Is Nothing Then
+                Cursor.Current = oCursor
+            End If
             LogError.Write(ex, "MergeDocument")
         End Try
 

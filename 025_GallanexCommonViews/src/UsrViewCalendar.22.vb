@@ -55,6 +55,7 @@ Partial Public Class UsrViewCalendar
     ''' </summary>
     ''' <remarks></remarks>
     Friend Sub OpenDialogPrint(ByVal CreateTypeDefault As Integer)
+        Dim cCursor As Cursor = Cursor.Current
         Try
 
             If Schedule1.SelectedAppointments.Count = 0 Then
@@ -95,7 +96,6 @@ Partial Public Class UsrViewCalendar
                 End If
 
                 'setting cursor to wait
-                Dim cCursor As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
                 ' Cnt and i go to every dialog so it knows the total count and its own position
                 ' among the selected items.
@@ -167,9 +167,11 @@ Partial Public Class UsrViewCalendar
                         'Phase Activity
                         Dim activityCompanys As Act.Framework.Companies.CompanyList = oActivity.GetCompanies
                         Dim activityGroups As Act.Framework.Groups.GroupList = oActivity.GetGroups
-                        ' The first contact on the activity becomes the primary contact for the
-                        ' merge.
-                        PrimaryContact = Gallanex.Common.Classes.Activities.GetCurrentContact(HostApplication, HostFramework, oActivity.ActivityContacts(0).Key.ToString, False)
+                        ' The first contact on the activity, if any, becomes the primary contact
+                        ' for the merge.
+                        If oActivity.ActivityContacts.Count > 0 Then
+                            PrimaryContact = Gallanex.Common.Classes.Activities.GetCurrentContact(HostApplication, HostFramework, oActivity.ActivityContacts(0).Key.ToString, False)
+                        End If
                         ' Only the first company and the first group are used. With none, each
                         ' stays Nothing.
                         If activityCompanys.Count > 0 Then
@@ -183,6 +185,7 @@ Partial Public Class UsrViewCalendar
                         ' The dialog is modal, so the loop waits and activities are merged one at
                         ' a time in selection order.
                         objForm.ShowDialog()
+                        objForm.Dispose()
                     End If
 
                 Next
@@ -195,6 +198,11 @@ Partial Public Class UsrViewCalendar
             End If
         Catch ex As Exception
             ' Any exception stops the loop, so the remaining selected activities are not merged.
+            ' The progress bar is closed and the cursor restored.
+            If oProgressBar IsNot Nothing Then
+                oProgressBar.Close()
+            End If
+            Cursor.Current = cCursor
             LogError.Write(ex, "MergeDocument")
         End Try
 
