@@ -49,15 +49,18 @@ Partial Public Class UsrViewCalendar
                 ' attached, each Update could come back through ActivityUpdateComplete, which
                 ' calls this method again. Keep the Add call paired with this Remove.
                 RemoveHostAppplicationHandlers()
-                For Each activity As Activity In ActivityList
-                    ' Instances already accepted are skipped, so a fully accepted activity causes
-                    ' no Update calls at all.
-                    If activity.InvitationStatus <> ActivityInvitationStatus.Accepted Then
-                        activity.InvitationStatus = ActivityInvitationStatus.Accepted
-                        activity.Update()
-                    End If
-                Next
-                AddHostAppplicationHandlers()
+                Try
+                    For Each activity As Activity In ActivityList
+                        ' Instances already accepted are skipped, so a fully accepted activity causes
+                        ' no Update calls at all.
+                        If activity.InvitationStatus <> ActivityInvitationStatus.Accepted Then
+                            activity.InvitationStatus = ActivityInvitationStatus.Accepted
+                            activity.Update()
+                        End If
+                    Next
+                Finally
+                    AddHostAppplicationHandlers()
+                End Try
             End If
         Catch ex As Exception
             LogError.Write(ex, "InvitationAlwaysAccept")
@@ -353,26 +356,29 @@ Partial Public Class UsrViewCalendar
             ' Super tooltips are suppressed while the edit form is open and turned back on once it
             ' returns.
             ShowSuperToolTip = False
-            Cursor.Current = Cursors.WaitCursor
+            Try
+                Cursor.Current = Cursors.WaitCursor
 
 
-            ' In library modes the type rule and Ctrl+Alt are both ignored and the Generic form is
-            ' always used, unlike ClearActivity.
-            If EntityViewMode = EntityViewMode.LibraryDoctor Or EntityViewMode = EntityViewMode.LibraryPatients Then
-                Gallanex.Common.Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, False, Gallanex.Common.Classes.Activities.EditStyle.Generic, EntityManagerExtended, EntityManagerRelation)
-            Else
-                Dim EditStyle1 As Gallanex.Common.Classes.Activities.EditStyle
+                ' In library modes the type rule and Ctrl+Alt are both ignored and the Generic form is
+                ' always used, unlike ClearActivity.
+                If EntityViewMode = EntityViewMode.LibraryDoctor Or EntityViewMode = EntityViewMode.LibraryPatients Then
+                    Gallanex.Common.Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, False, Gallanex.Common.Classes.Activities.EditStyle.Generic, EntityManagerExtended, EntityManagerRelation)
+                Else
+                    Dim EditStyle1 As Gallanex.Common.Classes.Activities.EditStyle
 
-                EditStyle1 = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, Activity.TypeName)
+                    EditStyle1 = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, Activity.TypeName)
 
-                If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                    EditStyle1 = Gallanex.Common.Classes.Activities.EditStyle.Activity
+                    If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
+                        EditStyle1 = Gallanex.Common.Classes.Activities.EditStyle.Activity
+                    End If
+
+                    Gallanex.Common.Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, False, EditStyle1, EntityManagerExtended, EntityManagerRelation)
                 End If
 
-                Gallanex.Common.Classes.Activities.EditActivity(HostApplication, HostFramework, EntityDataMode, Activity, False, EditStyle1, EntityManagerExtended, EntityManagerRelation)
-            End If
-
-            ShowSuperToolTip = True
+            Finally
+                ShowSuperToolTip = True
+            End Try
 
 
         Catch ex As Exception

@@ -51,18 +51,19 @@ Partial Public Class UsrViewCalendar
                 ' The accept updates run between this detach and the reattach below, so the
                 ' host handlers attached by that pair do not see them.
                 Me.RemoveHostAppplicationHandlers()
-
-                Dim lAct As Act.Framework.Activities.Activity
-                For Each lAct In lisWithInvitationStatus
-                    ' Already accepted instances are skipped, so repeated calls for the same
-                    ' activity write nothing new.
-                    If lAct.InvitationStatus <> ActivityInvitationStatus.Accepted Then
-                        lAct.InvitationStatus = ActivityInvitationStatus.Accepted
-                        lAct.Update()
-                    End If
-                Next
-
-                Me.AddHostAppplicationHandlers()
+                Try
+                    Dim lAct As Act.Framework.Activities.Activity
+                    For Each lAct In lisWithInvitationStatus
+                        ' Already accepted instances are skipped, so repeated calls for the same
+                        ' activity write nothing new.
+                        If lAct.InvitationStatus <> ActivityInvitationStatus.Accepted Then
+                            lAct.InvitationStatus = ActivityInvitationStatus.Accepted
+                            lAct.Update()
+                        End If
+                    Next
+                Finally
+                    Me.AddHostAppplicationHandlers()
+                End Try
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "InvitationAlwaysAccept")
@@ -394,27 +395,27 @@ Partial Public Class UsrViewCalendar
                 ' Tooltips are turned off while the edit runs and turned back on once the edit
                 ' call returns.
                 Me.ShowSuperToolTip = False
+                Try
+                    Cursor.Current = Cursors.WaitCursor
 
+                    ' Unlike ClearActivity, the calendar view modes ignore both the per-type form
+                    ' and the Ctrl+Alt override.
+                    If Me.EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.ImpactCalendar Or Me.EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.CalendarView Then
+                        'Calendar View CRM
+                        Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, Activity, False, Gallanex.Common.Classes.Activities.EditStyle.Impact_DefaultBlank, Me.EntityManagerExtended, EntityManagerRelation)
+                    Else
+                        Dim EditStyle As Gallanex.Common.Classes.Activities.EditStyle
+                        EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(Me.odsTypesEditForms, Activity.TypeName)
 
-                Cursor.Current = Cursors.WaitCursor
+                        If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
+                            EditStyle = Gallanex.Common.Classes.Activities.EditStyle.Default
+                        End If
 
-                ' Unlike ClearActivity, the calendar view modes ignore both the per-type form
-                ' and the Ctrl+Alt override.
-                If Me.EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.ImpactCalendar Or Me.EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.CalendarView Then
-                    'Calendar View CRM
-                    Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, Activity, False, Gallanex.Common.Classes.Activities.EditStyle.Impact_DefaultBlank, Me.EntityManagerExtended, EntityManagerRelation)
-                Else
-                    Dim EditStyle As Gallanex.Common.Classes.Activities.EditStyle
-                    EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(Me.odsTypesEditForms, Activity.TypeName)
-
-                    If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
-                        EditStyle = Gallanex.Common.Classes.Activities.EditStyle.Default
+                        Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, Activity, False, EditStyle, Me.EntityManagerExtended, EntityManagerRelation)
                     End If
-
-                    Gallanex.Common.Classes.Activities.EditActivity(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, Activity, False, EditStyle, Me.EntityManagerExtended, EntityManagerRelation)
-                End If
-
-                Me.ShowSuperToolTip = True
+                Finally
+                    Me.ShowSuperToolTip = True
+                End Try
 
             End If
         Catch ex As Exception
