@@ -157,6 +157,7 @@ Partial Public Class UsrViewCalendar
         If ViewModeCurrent = ViewMode.Schedule Then
             Select Case Schedule1.View
                 Case ScheduleView.Week
+                    If Schedule1.Dates.Count <= 1 Then Exit Sub
                     Schedule1.Dates.RemoveAt(Schedule1.Dates.Count - 1)
                     WorkWeekDaysCount = Schedule1.Dates.Count
                     RefreshCalendar()
@@ -438,6 +439,7 @@ Partial Public Class UsrViewCalendar
             Return Me.EntityManagerProject.GetCustomEntitiesByID(Nothing, ProjectsGuid)
 
         Catch ex As Exception
+            LogError.Write(ex, "GetProjectEntitiesForCalendar")
 
         End Try
 

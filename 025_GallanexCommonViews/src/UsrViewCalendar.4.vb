@@ -159,6 +159,8 @@ Partial Public Class UsrViewCalendar
         If ViewModeCurrent = ViewMode.Schedule Then
             Select Case Schedule1.View
                 Case ScheduleView.WorkWeek
+                    ' The last day is kept, so the work week never ends with no date.
+                    If Schedule1.Dates.Count <= 1 Then Exit Sub
                     Schedule1.Dates.RemoveAt(Schedule1.Dates.Count - 1)
                     ' Stored so that a later switch back to work week rebuilds the same number of
                     ' days.
@@ -419,7 +421,7 @@ Partial Public Class UsrViewCalendar
     ''' <summary>
     ''' Merges two sets of projects: those whose start or end date falls in the visible range, and
     ''' open projects whose date range contains the current calendar date. Any exception is
-    ''' swallowed and Nothing is returned.
+    ''' logged and Nothing is returned.
     ''' </summary>
     Private Function GetProjectEntitiesForCalendar() As Act.Framework.CustomEntities.CustomEntityList(Of Gallanex.Common.Classes.CustomSubEntityGallanex)
         Try
@@ -466,7 +468,7 @@ Partial Public Class UsrViewCalendar
 
             Return EntityManagerProject.GetCustomEntitiesByID(Nothing, IDsArray)
         Catch ex As Exception
-
+            LogError.Write(ex, "GetProjectEntitiesForCalendar")
         End Try
     End Function
 
