@@ -1050,7 +1050,7 @@ Partial Public Class UsrViewCalendar
         '
         'mnuSortAscending
         '
-        Me.mnuSortAscending.ImageIndex = 95
+        Me.mnuSortAscending.ImageIndex = 94
         Me.mnuSortAscending.Key = "mnuSortAscending"
         Me.mnuSortAscending.Name = "mnuSortAscending"
         Me.mnuSortAscending.Text = "Sort Ascending"

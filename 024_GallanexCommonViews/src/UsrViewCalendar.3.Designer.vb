@@ -614,7 +614,7 @@ Partial Public Class UsrViewCalendar
         Me.mnuSortDescending.Key = "mnuSortDescending"
         Me.mnuSortDescending.Name = "mnuSortDescending"
         Me.mnuSortDescending.Text = "Sort Descending"
-        Me.mnuSortAscending.ImageIndex = 95
+        Me.mnuSortAscending.ImageIndex = 94
         Me.mnuSortAscending.Key = "mnuSortAscending"
         Me.mnuSortAscending.Name = "mnuSortAscending"
         Me.mnuSortAscending.Text = "Sort Ascending"
