@@ -80,12 +80,12 @@ Partial Public Class UsrViewCalendar
 		SyncACTHeaderDates()
 		If ViewModeCurrent = ViewMode.Timeline Then BindSelectorsAll()
 
+		Dim cCurCursor As Cursor = Cursor.Current
 		Try
 
 			oProgress = New frmProgressBar
 			oProgress.Text = "I-Calendar"
 			oProgress.Owner = HostApplication
-			Dim cCurCursor As Cursor = Cursor.Current
 			Cursor.Current = Cursors.WaitCursor
 
 			sContactsDisplayType = PreferencesCVP.GetValue("Schedule.ContactsDisplay")
@@ -603,6 +603,7 @@ Partial Public Class UsrViewCalendar
 
 #End Region
 			Else
+				CurrentActivityList = Nothing
 			End If
 
 
@@ -748,7 +749,7 @@ Partial Public Class UsrViewCalendar
 					If CDec(Preferences.GetValue("View.AutoRefreshMinutes")) = 0 Then
 						TimerRefresh.Interval = 30000 '30 seconds
 					Else
-						TimerRefresh.Interval = Convert.ToInt32(60000 * CDec(PreferencesCVP.GetValue("View.AutoRefreshMinutes")))
+						TimerRefresh.Interval = Convert.ToInt32(60000 * CDec(Preferences.GetValue("View.AutoRefreshMinutes")))
 					End If
 					' No interval is shorter than 6000 ms.
 					If TimerRefresh.Interval < 6000 Then TimerRefresh.Interval = 6000
@@ -771,14 +772,14 @@ Partial Public Class UsrViewCalendar
 				Timeline.Refetch()
 				Timeline.Refresh()
 			End If
-			Cursor.Current = cCurCursor
-
-			oProgress.Close()
-
 		Catch ex As Exception
 			' Any exception ends the refresh here. It is logged and not rethrown, so the views
 			' keep whatever was placed before the failure.
 			LogError.Write(ex, "RefreshCalendarViewPlus")
+		Finally
+			Cursor.Current = cCurCursor
+
+			If oProgress IsNot Nothing Then oProgress.Close()
 		End Try
 
 

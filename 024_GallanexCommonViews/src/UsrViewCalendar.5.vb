@@ -89,6 +89,8 @@ Partial Class UsrViewCalendar 'part 13
         usrViewTaskList.LookupShowOnlyTimeless = (PreferencesCVP.GetValue("Only Show Timeless") = "TRUE")
         usrViewTaskList.LookupShowPrivate = (PreferencesCVP.GetValue("Show Private") = "TRUE")
 
+        Dim defaultcursor As Cursor
+        defaultcursor = Cursor.Current
         Try
             CalendarMultipleColumns()
 
@@ -97,9 +99,6 @@ Partial Class UsrViewCalendar 'part 13
 
             oProgress.Text = "Impact - Calendar View Plus"
             oProgress.Owner = HostApplication
-
-            Dim defaultcursor As Cursor
-            defaultcursor = Cursor.Current
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
@@ -496,15 +495,14 @@ Partial Class UsrViewCalendar 'part 13
             ' The day view follows the start of the main schedule's selection.
             ScheduleDayView.Date = Schedule1.SelectedDays.Start
 
-            Cursor.Current = defaultcursor
-
-            oProgress.Close()
-
-
         Catch ex As Exception
             ' Failures are logged under this tag and not rethrown. Whatever was loaded before the
             ' failure stays displayed.
             LogError.Write(ex, "RefreshCalendarViewPlus")
+        Finally
+            ' The cursor is restored and the progress window closed whether or not the load failed.
+            Cursor.Current = defaultcursor
+            If oProgress IsNot Nothing Then oProgress.Close()
         End Try
 
     End Sub
