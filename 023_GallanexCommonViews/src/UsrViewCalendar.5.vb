@@ -162,7 +162,7 @@ Partial Public Class UsrViewCalendar
                                 PaintText = e.DateTime.ToLongDateString()
                             Case columnWidth > e.Graphics.MeasureString(TodayDate.ToString("dddd, MMMM dd"), dayOfWeekFont).Width
                                 PaintText = e.DateTime.ToString("dddd, MMMM dd") 'thursday, february 1
-                            Case columnWidth > e.Graphics.MeasureString(TodayDate.ToShortDateString, dayOfWeekFont).Width
+                            Case columnWidth > e.Graphics.MeasureString(TodayDate.ToString("ddd, MMM dd"), dayOfWeekFont).Width
                                 PaintText = e.DateTime.ToString("ddd, MMM dd") ' thurs, feb 1
                             Case Else
                                 PaintText = e.DateTime.ToShortDateString()
@@ -174,6 +174,7 @@ Partial Public Class UsrViewCalendar
                         ' = Bounds.X + 40. It is drawn 5 pixels below the top.
                         Dim PaintRect As Rectangle = New Rectangle(e.Bounds.X + ((e.Bounds.Width / 2) - ((Size.Width + 20) / 2)), e.Bounds.Y + 5, e.Bounds.Width, e.Bounds.Height)
                         e.Graphics.DrawString(PaintText, dayOfWeekFont, e.ForeBrush, PaintRect)
+                        dayOfWeekFont.Dispose()
                         e.Handled = True
                     End If
                 Case OwnerDrawnArea.DayColumnHeader
@@ -186,6 +187,7 @@ Partial Public Class UsrViewCalendar
                         'This sub specificly draws the First day of the month in Month view
                         Dim T As Rectangle = New Rectangle(e.Bounds.X + 5, e.Bounds.Y + 5, e.Bounds.Width, e.Bounds.Height)
                         e.Graphics.DrawString(MonthName(e.DateTime.Month, False).Substring(0, 3).ToUpper & " 1", dayOfMonthFont, e.ForeBrush, T)
+                        dayOfMonthFont.Dispose()
                         e.Handled = True
                     Else
                         e.PaintBackground()
@@ -196,6 +198,7 @@ Partial Public Class UsrViewCalendar
                         Else
                             e.Graphics.DrawString(e.DateTime.Day.ToString, DayFont, e.ForeBrush, r)
                         End If
+                        DayFont.Dispose()
                         e.Handled = True
                     End If
                 Case OwnerDrawnArea.TimeIntervals
@@ -206,8 +209,12 @@ Partial Public Class UsrViewCalendar
                         ' "-1" from the preference is replaced by a fixed default ARGB value. A
                         ' non-numeric value makes CInt throw, and the catch below logs it.
                         If strColor = "-1" Then strColor = "-526345"
-                        e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(CInt(strColor))), e.Bounds) 'background for saturday and sunday
-                        e.Graphics.DrawRectangle(New Pen(SystemBrushes.ControlLight), e.Bounds)
+                        Using weekendBrush As New SolidBrush(System.Drawing.Color.FromArgb(CInt(strColor)))
+                            e.Graphics.FillRectangle(weekendBrush, e.Bounds) 'background for saturday and sunday
+                        End Using
+                        Using weekendPen As New Pen(SystemBrushes.ControlLight)
+                            e.Graphics.DrawRectangle(weekendPen, e.Bounds)
+                        End Using
                         e.Handled = True
                     End If
             End Select
@@ -338,12 +345,10 @@ Partial Public Class UsrViewCalendar
                                     mCurrentColumnValue = Activity.Regarding
                                 End If
                             End If
-                            ' With labels on, the label is the first lFieldLabelLength characters
-                            ' of DataMember, so lFieldLabelLength must not exceed that length.
-                            ' Otherwise the exception lands in the catch and the whole text comes
-                            ' back empty. A divider or line break is always added after each
-                            ' value, including the last.
-                            AppointmentText += IIf(lFieldLabel, GridEXVisibleColumn.DataMember.ToUpper.Substring(0, lFieldLabelLength) & ": ", "").ToString & mCurrentColumnValue & IIf(lEachFieldOnItsOwnLine, vbCrLf, sDividerCharacter).ToString
+                            ' With labels on, the label is at most the first lFieldLabelLength
+                            ' characters of DataMember. A divider or line break is always added
+                            ' after each value, including the last.
+                            AppointmentText += IIf(lFieldLabel, GridEXVisibleColumn.DataMember.ToUpper.Substring(0, System.Math.Min(lFieldLabelLength, GridEXVisibleColumn.DataMember.Length)) & ": ", "").ToString & mCurrentColumnValue & IIf(lEachFieldOnItsOwnLine, vbCrLf, sDividerCharacter).ToString
                         End If
                     Else
                         ' A Nothing value still adds a divider, so later fields keep their

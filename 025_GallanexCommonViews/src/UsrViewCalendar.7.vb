@@ -47,6 +47,7 @@ Partial Public Class UsrViewCalendar
                     Dim x As New Font(Schedule1.DayFont.FontFamily, Schedule1.DayFont.Size, FontStyle.Bold)
                     Dim rect As New Rectangle(e.Bounds.X + 5, e.Bounds.Y + 5, e.Bounds.Width, e.Bounds.Height)
                     e.Graphics.DrawString(DateAndTime.MonthName(e.DateTime.Month).Substring(0, 3).ToUpper & " 1", x, e.ForeBrush, rect)
+                    x.Dispose()
                     e.Handled = True
                 Else
                     e.PaintBackground()
@@ -59,6 +60,7 @@ Partial Public Class UsrViewCalendar
                     Else
                         e.Graphics.DrawString(e.DateTime.Day.ToString, x, e.ForeBrush, rect)
                     End If
+                    x.Dispose()
                     e.Handled = True
                 End If
             End If
@@ -167,13 +169,12 @@ Partial Public Class UsrViewCalendar
                                 FieldValue = Activity.Regarding
                             End If
 
-                            ' Substring needs 0 <= lFieldLabelLength <= the DataMember length.
-                            ' Outside that range it throws, and the catch makes the whole text
-                            ' String.Empty. Every field, including the last, gets a trailing
+                            ' The label is at most the first lFieldLabelLength characters of the
+                            ' DataMember. Every field, including the last, gets a trailing
                             ' divider or CRLF. With " | ", the fields "Call" and "Lunch" give
                             ' "Call | Lunch | ".
                             AppointmentText = AppointmentText + _
-                            IIf(lFieldLabel, GCField.DataMember.ToUpper.Substring(0, lFieldLabelLength) + ": ", "") + _
+                            IIf(lFieldLabel, GCField.DataMember.ToUpper.Substring(0, System.Math.Min(lFieldLabelLength, GCField.DataMember.Length)) + ": ", "") + _
                             FieldValue + _
                             IIf(lEachFieldOnItsOwnLine, vbCrLf, sDividerCharacter)
                         End If
