@@ -141,7 +141,7 @@ Partial Public Class UsrViewCalendar
             If lSchedule.ShowToolTips Then
                 SuperToolTip.HideActiveToolTip()
                 appointment = lSchedule.GetAppointmentAt(e.X, e.Y)
-                If appointment IsNot Nothing Then
+                If appointment IsNot Nothing AndAlso TypeOf (appointment.Tag) Is Act.Framework.Activities.Activity Then
                     Dim lActivity As Activity = DirectCast(appointment.Tag, Act.Framework.Activities.Activity)
                     ' A private activity the logged-in user did not organize shows only date and
                     ' time; regarding, attendees, duration, location and extended fields stay
@@ -164,6 +164,8 @@ Partial Public Class UsrViewCalendar
                             "Time:          " & lActivity.OccurTime.ToShortTimeString & vbLf & _
                             "Duration :    " & lActivity.Duration & vbLf & _
                             "Location :    " & lActivity.Location
+                        Else
+                            appointment.Description = String.Empty
                         End If
                         If PreferencesCVP.GetValue("Schedule.SuperTooltip.SwitchExtended") <> "FALSE" Then
                             appointment.Description = appointment.Description & GetAppointmentDescription(lActivity, appointment, lProjectSubEntity, _
@@ -378,6 +380,13 @@ Partial Public Class UsrViewCalendar
                 ' If the root condition itself was the banner filter and nothing hangs under it,
                 ' the filter starts again from scratch.
                 If condition.Conditions.Count = 0 And condition.Field.Key.ToUpper = "ACTIVITY IsBanner".ToUpper Then condition = Nothing
+                ' The rule conditions an earlier call joined carry their rule's key; they are
+                ' removed, so the rules below are not joined again on every call.
+                If condition IsNot Nothing Then
+                    For i As Integer = condition.Conditions.Count - 1 To 0 Step -1
+                        If condition.Conditions(i).Key IsNot Nothing Then condition.RemoveCondition(condition.Conditions(i))
+                    Next
+                End If
             End If
             Dim lRuleExists As Boolean = False
             Dim row As DataRow
@@ -392,8 +401,10 @@ Partial Public Class UsrViewCalendar
                         CType(row("ConditionOperator"), Janus.Windows.Schedule.ConditionOperator), row("Value1"), row("Value2"))
                         condition.Key = CType(row("Key"), String)
                     Else
-                        condition.AddCondition(Janus.Windows.Schedule.LogicalOperator.And, New ScheduleFilterCondition(Schedule1.Fields(row("TargetColumn").ToString), _
-                        CType(row("ConditionOperator"), Janus.Windows.Schedule.ConditionOperator), row("Value1"), row("Value2")))
+                        Dim ruleCondition As New ScheduleFilterCondition(Schedule1.Fields(row("TargetColumn").ToString), _
+                        CType(row("ConditionOperator"), Janus.Windows.Schedule.ConditionOperator), row("Value1"), row("Value2"))
+                        ruleCondition.Key = CType(row("Key"), String)
+                        condition.AddCondition(Janus.Windows.Schedule.LogicalOperator.And, ruleCondition)
                     End If
 
 
@@ -429,6 +440,9 @@ Partial Public Class UsrViewCalendar
                 condition2.Value2 = condition.Value2
                 condition2.ValueField1 = condition.ValueField1
                 condition2.ValueField2 = condition.ValueField2
+                For Each subCondition As ScheduleFilterCondition In condition.Conditions
+                    condition2.AddCondition(subCondition.LogicalOperator, subCondition)
+                Next
                 Schedule1.FilterCondition = condition2
             End If
             Exit Sub

@@ -51,7 +51,7 @@ Partial Public Class UsrViewCalendar
             If Schedule1.ShowToolTips = True Then
                 SuperToolTip.HideActiveToolTip()
                 Dim appmnt As ScheduleAppointment = Schedule1.GetAppointmentAt(e.X, e.Y)
-                If appmnt IsNot Nothing Then
+                If appmnt IsNot Nothing AndAlso TypeOf appmnt.Tag Is Activity Then
 
                     Dim A As Activity = appmnt.Tag
                     If A.IsPrivate = True And A.IsLoggedUserOrganizer = False Then
@@ -65,6 +65,8 @@ Partial Public Class UsrViewCalendar
                         If PreferencesCVP.GetValue("Schedule.SuperTooltip.SwitchStandard") <> "FALSE" Then
                             appmnt.Description = "Regarding:  " & A.Regarding & vbLf & "With:           " & A.ScheduledWith & vbLf & "Date:          " & A.OccurTime.ToLongDateString & vbLf & "Time:          " & A.OccurTime.ToShortTimeString & vbLf _
                             & "Duration :    " & A.Duration & vbLf & "Location :    " & A.Location
+                        Else
+                            appmnt.Description = String.Empty
                         End If
                         If PreferencesCVP.GetValue("Schedule.SuperTooltip.SwitchExtended") <> "FALSE" Then
                             ' The extended text is appended to whatever Description already
@@ -260,6 +262,13 @@ Partial Public Class UsrViewCalendar
                 ' dropped entirely, so the rebuilt filter starts empty rather than still
                 ' hiding banners.
                 If FilterCondition.Conditions.Count = 0 And FilterCondition.Field.Key.ToUpper = "ACTIVITY IsBanner".ToUpper Then FilterCondition = Nothing
+                ' The rule conditions an earlier call joined carry their rule's key; they are
+                ' removed, so the rules below are not joined again on every call.
+                If Not FilterCondition Is Nothing Then
+                    For i As Integer = FilterCondition.Conditions.Count - 1 To 0 Step -1
+                        If Not FilterCondition.Conditions(i).Key Is Nothing Then FilterCondition.RemoveCondition(FilterCondition.Conditions(i))
+                    Next
+                End If
             End If
 
             Dim anyR As Boolean = False
@@ -273,7 +282,9 @@ Partial Public Class UsrViewCalendar
                         FilterCondition = New ScheduleFilterCondition(Schedule1.Fields.Item(dr("TargetColumn")), dr("ConditionOperator"), dr("Value1"), dr("Value2"))
                         FilterCondition.Key = dr("Key")
                     Else
-                        FilterCondition.AddCondition(Janus.Windows.Schedule.LogicalOperator.Or, New ScheduleFilterCondition(Schedule1.Fields.Item(dr("TargetColumn")), dr("ConditionOperator"), dr("Value1"), dr("Value2")))
+                        Dim RuleCondition As New ScheduleFilterCondition(Schedule1.Fields.Item(dr("TargetColumn")), dr("ConditionOperator"), dr("Value1"), dr("Value2"))
+                        RuleCondition.Key = dr("Key")
+                        FilterCondition.AddCondition(Janus.Windows.Schedule.LogicalOperator.Or, RuleCondition)
                     End If
                 End If
             Next
@@ -310,6 +321,9 @@ Partial Public Class UsrViewCalendar
                 f.Value2 = FilterCondition.Value2
                 f.ValueField1 = FilterCondition.ValueField1
                 f.ValueField2 = FilterCondition.ValueField2
+                For Each SubCondition As ScheduleFilterCondition In FilterCondition.Conditions
+                    f.AddCondition(SubCondition.LogicalOperator, SubCondition)
+                Next
 
                 Schedule1.FilterCondition = f
             End If
