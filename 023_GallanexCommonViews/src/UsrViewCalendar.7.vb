@@ -214,11 +214,12 @@ Partial Public Class UsrViewCalendar
                     e.Cancel = True
                 Else
                     ' Caption and color changes are not written back to the activity.
-                    If e.PropertyChanged = AppointmentChange.Caption Or e.PropertyChanged = AppointmentChange.Color Then Exit Sub
+                    If e.PropertyChanged = AppointmentChange.Caption Or e.PropertyChanged = AppointmentChange.Color Then AddHostAppplicationHandlers() : Exit Sub
 
                     Dim ACT As Activity = e.Appointment.Tag
                     If ACT Is Nothing Then
                         MessageBox.Show("This activity has been deleted by its organizer. It can not be changed.", "I-Calendar", MessageBoxButtons.OK, MessageBoxIcon.None)
+                        AddHostAppplicationHandlers()
                         Exit Sub
                     End If
                     Dim CancelEventOccured As Boolean = False
@@ -385,7 +386,7 @@ Partial Public Class UsrViewCalendar
 
                     ' A cleared activity may only be dropped after the user agrees to unclear it;
                     ' otherwise the drop is cancelled.
-                    If ACT.IsCleared AndAlso UnClearActivity(HostApplication, ACT) <> DialogResult.Yes Then
+                    If ACT IsNot Nothing AndAlso ACT.IsCleared AndAlso UnClearActivity(HostApplication, ACT) <> DialogResult.Yes Then
                         e.Cancel = True
                         Exit Sub
                     End If

@@ -198,11 +198,12 @@ Partial Public Class UsrViewCalendar
             Else
                 ' Reminder and column (owner) changes are not written here. Column changes are
                 ' handled in Schedule1_DroppingAppointment.
-                If e.PropertyChanged = Janus.Windows.Schedule.AppointmentChange.ReminderTimeSpan Or e.PropertyChanged = Janus.Windows.Schedule.AppointmentChange.Owner Then Exit Sub
+                If e.PropertyChanged = Janus.Windows.Schedule.AppointmentChange.ReminderTimeSpan Or e.PropertyChanged = Janus.Windows.Schedule.AppointmentChange.Owner Then AddHostAppplicationHandlers() : Exit Sub
 
                 Dim Activity As Activity = e.Appointment.Tag
                 If Activity Is Nothing Then
                     MessageBox.Show("This activity has been deleted by its organizer. It can not be changed.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.None)
+                    AddHostAppplicationHandlers()
                     Exit Sub
                 End If
                 Dim ChangeAllowed As Boolean = False
@@ -377,7 +378,7 @@ Partial Public Class UsrViewCalendar
 
                 ' Here the user is offered to unclear the activity. Declining cancels the
                 ' drop.
-                If Activity.IsCleared Then
+                If Activity IsNot Nothing AndAlso Activity.IsCleared Then
                     Dim r As DialogResult = Classes.Activities.UnClearActivity(Me.HostApplication, Activity)
                     If r <> Windows.Forms.DialogResult.Yes Then
                         e.Cancel = True
