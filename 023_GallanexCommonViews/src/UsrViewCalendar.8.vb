@@ -319,6 +319,7 @@ Partial Public Class UsrViewCalendar
             End If
 
         Catch ex As Exception
+            LogError.Write(ex, "RefreshTaskList")
         End Try
     End Sub
 
@@ -366,7 +367,7 @@ Partial Public Class UsrViewCalendar
         Try
             RefreshCalendar()
         Catch ex As Exception
-
+            LogError.Write(ex, "schedules_DatesChanged")
         End Try
     End Sub
 
@@ -471,7 +472,7 @@ Partial Public Class UsrViewCalendar
             ' Every appointment selected in Schedule1 moves to the dropped day, not the drag
             ' payload.
             For Each appointment As ScheduleAppointment In Schedule1.SelectedAppointments
-                Dim activity As Activity = CType(appointment.Tag, Activity)
+                Dim activity As Activity = TryCast(appointment.Tag, Activity)
 
                 If Not activity Is Nothing Then
                     Classes.Activities.UpdateActivityOccurDate(activity, d)
@@ -510,8 +511,9 @@ Partial Public Class UsrViewCalendar
                     ' DayOfWeek counts Sunday as 0, so AddDays(-DayOfWeek) lands on the Sunday
                     ' on or before the click. The +1..+7 offsets then give Monday through the
                     ' following Sunday. For example, clicking a Wednesday (3) goes back 3
-                    ' days, and day0 is the Monday after. Clicking a Sunday selects the week
-                    ' that starts the next day.
+                    ' days, and day0 is the Monday after. A clicked Sunday is first moved
+                    ' back a week, so the selected week ends on it.
+                    If dateTemp.DayOfWeek() = System.DayOfWeek.Sunday Then dateTemp = dateTemp.AddDays(-7)
                     Dim day0 As DateTime = dateTemp.AddDays(-dateTemp.DayOfWeek()).AddDays(1)
                     Dim day1 As DateTime = dateTemp.AddDays(-dateTemp.DayOfWeek()).AddDays(2)
                     Dim day2 As DateTime = dateTemp.AddDays(-dateTemp.DayOfWeek()).AddDays(3)
@@ -560,6 +562,7 @@ Partial Public Class UsrViewCalendar
 
                 If act Is Nothing Then
                     MessageBox.Show("This activity has been deleted by its organizer. It can not be changed.", "I-Calendar", MessageBoxButtons.OK, MessageBoxIcon.None)
+                    e.Cancel = True
                 Else
 
                     Dim changeConfirmed As Boolean = False
@@ -569,6 +572,8 @@ Partial Public Class UsrViewCalendar
                         ' User will be asked if they actually want to clear the activity.
                         If Classes.Activities.UnClearActivity(HostApplication, act) = DialogResult.Yes Then
                             changeConfirmed = True
+                        Else
+                            e.Cancel = True
                         End If
 
                     Else
@@ -647,9 +652,10 @@ Partial Public Class UsrViewCalendar
             End If
 
 
-            AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "Timeline_ItemChanging")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
 
     End Sub

@@ -262,6 +262,7 @@ Partial Public Class UsrViewCalendar
         Try
             RefreshCalendar()
         Catch ex As System.Exception
+            Gallanex.Common.Utilities.LogError.Write(ex, "schedule1_DatesChanged")
         End Try
     End Sub
 
@@ -352,7 +353,7 @@ Partial Public Class UsrViewCalendar
 
             For Each schAppointment As ScheduleAppointment In Schedule1.SelectedAppointments
 
-                oActivity = CType(schAppointment.Tag, Activity)
+                oActivity = TryCast(schAppointment.Tag, Activity)
 
                 If Not oActivity Is Nothing Then
                     Gallanex.Common.Classes.Activities.UpdateActivityOccurDate(oActivity, dayOfMonth)
@@ -390,7 +391,9 @@ Partial Public Class UsrViewCalendar
 
                     ' AddDays(-DayOfWeek) steps back to Sunday, and adding 1 to 7 gives Monday
                     ' through the following Sunday. For example, a Wednesday (DayOfWeek 3) steps
-                    ' back 3 days, then adds 1 to reach Monday.
+                    ' back 3 days, then adds 1 to reach Monday. A clicked Sunday is first moved
+                    ' back a week, so the selected week ends on it.
+                    If dropDate.DayOfWeek = System.DayOfWeek.Sunday Then dropDate = dropDate.AddDays(-7)
                     Dim mondayOfWeek As Date = dropDate.AddDays(-dropDate.DayOfWeek).AddDays(1)
                     Dim tuesdayOfWeek As Date = dropDate.AddDays(-dropDate.DayOfWeek).AddDays(2)
                     Dim wednesdayOfWeek As Date = dropDate.AddDays(-dropDate.DayOfWeek).AddDays(3)
@@ -443,6 +446,7 @@ Partial Public Class UsrViewCalendar
                 ' A Nothing tag is reported as an activity deleted by its organizer.
                 If oActivity Is Nothing Then
                     MessageBox.Show("This activity has been deleted by its organizer. It can not be changed.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.None)
+                    e.Cancel = True
                 Else
 
                     Dim bAllowAccess As Boolean = False
@@ -451,6 +455,8 @@ Partial Public Class UsrViewCalendar
                     If oActivity.IsCleared Then
                         If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, oActivity) = DialogResult.Yes Then
                             bAllowAccess = True
+                        Else
+                            e.Cancel = True
                         End If
                     Else
                         If oActivity.IsLoggedUserOrganizer Then
@@ -517,10 +523,10 @@ Partial Public Class UsrViewCalendar
                 End If
             End If
 
-            AddHostAppplicationHandlers()
-
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "Timeline_ItemChanging")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
