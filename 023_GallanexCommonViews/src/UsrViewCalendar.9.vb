@@ -68,7 +68,7 @@ Partial Public Class UsrViewCalendar
                 End If
                 ' A cleared activity is changed only after the user agrees to unclear it. Any
                 ' answer but Yes cancels the drop.
-                If activity.IsCleared Then
+                If activity IsNot Nothing AndAlso activity.IsCleared Then
                     If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, activity) <> DialogResult.Yes Then
                         e.Cancel = True
                         AddHostAppplicationHandlers()
@@ -181,7 +181,8 @@ Partial Public Class UsrViewCalendar
             End If
             AddHostAppplicationHandlers()
         Catch ex As Exception
-
+            e.Cancel = True
+            AddHostAppplicationHandlers()
             LogError.Write(ex, "Schedule1_DroppingAppointment")
         End Try
 
@@ -196,7 +197,7 @@ Partial Public Class UsrViewCalendar
                 RefreshCalendar()
             End If
         Catch ex As Exception
-            'do nothing
+            LogError.Write(ex, "Timeline1_LastDateChanged")
         End Try
     End Sub
     Private Sub timeLine1_DoubleClick(sender As Object, e As Janus.Windows.TimeLine.TimeLineArea) Handles Timeline.TimeLineDoubleClicked

@@ -75,7 +75,7 @@ Partial Public Class UsrViewCalendar
     End If
 
     ' A cleared activity must be uncleared first. Any answer other than Yes cancels the drop.
-    If cActivity.IsCleared Then
+    If cActivity IsNot Nothing AndAlso cActivity.IsCleared Then
      Dim xResultClear As DialogResult = Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, cActivity)
      If Not xResultClear = Windows.Forms.DialogResult.Yes Then
       e.Cancel = True
@@ -200,6 +200,8 @@ Partial Public Class UsrViewCalendar
    AddHostAppplicationHandlers()
 
   Catch ex As Exception
+   e.Cancel = True
+   AddHostAppplicationHandlers()
    Call LogError.Write(ex, "Schedule1_DroppingAppointment")
   End Try
  End Sub
@@ -213,6 +215,7 @@ Partial Public Class UsrViewCalendar
     RefreshCalendar()
    End If
   Catch ex As Exception
+   Call LogError.Write(ex, "Timeline1_LastDateChanged")
   End Try
  End Sub
 
