@@ -164,7 +164,9 @@ Partial Public Class UsrViewCalendar
                 Dim image As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityManagerProject.ManagedEntity.Name & ".jpg"
                 If IO.File.Exists(image) Then
                     Using bckImage = New System.IO.FileStream(image, IO.FileMode.Open)
-                        myBitMap = Drawing.Image.FromStream(bckImage)
+                        Using tmpImage As Drawing.Image = Drawing.Image.FromStream(bckImage)
+                            myBitMap = New Bitmap(tmpImage)
+                        End Using
                     End Using
                 End If
             End If
