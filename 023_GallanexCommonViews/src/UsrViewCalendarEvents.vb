@@ -257,11 +257,10 @@ Inherits System.Windows.Forms.UserControl
 
                     End If
 
-                    ' This pass also clears sai.Owner. When the day view is in week or month view
-                    ' without monthly columns, the main appointment ends with no owner even if the
-                    ' earlier pass set one.
+                    ' This pass clears sai.Owner only when the main view's own setting already did,
+                    ' so the main appointment keeps any owner the earlier pass set.
                     If lAddActivityResourceDay = False Then
-                        sai.Owner = Nothing
+                        If lAddActivityResource = False Then sai.Owner = Nothing
                         daysa.Owner = Nothing
 
                     Else
@@ -506,7 +505,7 @@ Inherits System.Windows.Forms.UserControl
                             sai.SetValue("ico_IsRecurringEvent", (CurrentActivity.IsRecurringEvent Or CurrentActivity.RecurCount > 0))
                             ' ico_hasDetails holds the details as plain text, not a flag. The
                             ' timeline copies that same value from the main appointment.
-                            lDetails = Classes.RTF.ConvertMEMOtoASC(lDetails, New RichTextBox())
+                            lDetails = Classes.RTF.ConvertMEMOtoASC(lDetails, RTFTextBox)
 
                             sai.SetValue("ico_hasDetails", lDetails)
                             sai.SetValue("ico_IsAlarmed", CurrentActivity.IsAlarmed)
@@ -556,15 +555,18 @@ Inherits System.Windows.Forms.UserControl
 
                 Else
                     ' An activity outside the visible range still gets a bare appointment carrying
-                    ' only its times and Tag, in both schedules but not in the timeline.
+                    ' only its times and Tag, in both schedules but not in the timeline, when
+                    ' lAddActivity is True.
                     Dim sai As ScheduleAppointment = New ScheduleAppointment(CurrentActivity.OccurTime, CurrentActivity.OccurEndTime)
                     Dim Daysai As ScheduleAppointment = New ScheduleAppointment(CurrentActivity.OccurTime, CurrentActivity.OccurEndTime)
 
                     sai.Tag = CurrentActivity
                     Daysai.Tag = CurrentActivity
 
-                    Schedule1.Appointments.Add(sai)
-                    ScheduleDayView.Appointments.Add(Daysai)
+                    If lAddActivity = True Then
+                        Schedule1.Appointments.Add(sai)
+                        ScheduleDayView.Appointments.Add(Daysai)
+                    End If
 
 
                 End If
