@@ -176,7 +176,7 @@ Partial Public Class usrViewGeneric
                         ' picklist, the first one wins.
                         If Preferences.GetValue(Me.EntityName & ".Filter.CurrentCustom1Picklist") = "ACTIVITY PRIORITY" Then
 
-                            Dim tempselected1 As String = Preferences.GetValue(Me.EntityName & ".Filter1." & PreferencesEntity.GetValue(Me.EntityName & ".Filter.CurrentCustom1FieldName") & ".Selected")
+                            Dim tempselected1 As String = Preferences.GetValue(Me.EntityName & ".Filter1." & Preferences.GetValue(Me.EntityName & ".Filter.CurrentCustom1FieldName") & ".Selected")
 
                             For Each ggi2 As Janus.Windows.GridEX.GridEXRow In Me.GridEX_Custom1.GetRows
                                 dr = RulesDs2.Tables(0).NewRow
@@ -1296,7 +1296,7 @@ Partial Public Class usrViewGeneric
                         End If
 
                         Dim usercount As Integer
-                        If Preferences.GetValue("Calendar.OnlyActiveUsers") = "True" Then
+                        If Preferences.GetValue("Calendar.OnlyActiveUsers") = "TRUE" Then
                             usercount = Me.AryUsers.Count
                         Else
                             usercount = dsAvailableUsers.Tables("Rules").Rows.Count
