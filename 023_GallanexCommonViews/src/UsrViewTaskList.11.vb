@@ -177,6 +177,7 @@ Partial Public Class UsrViewTaskList
     End Sub
     Private Sub AddHandlersToolbar()
         RemoveHandlersToolbar()
+        AddHandler uiTaskListToolbarExtended.Resize, AddressOf uiTaskListToolbar_Resize
 
     End Sub
     Private Sub RemoveHandlersToolbar()
@@ -373,9 +374,8 @@ Partial Public Class UsrViewTaskList
                 .pnlOptionsVisible = False
                 .btnOptionsVisible = False
 
-                If .ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-                    usrGridEXActivities.GridEXAddHandlers()
-                End If
+                .ShowDialog()
+                usrGridEXActivities.GridEXAddHandlers()
             End With
             RefreshTaskListPlus()
             RefreshTaskListArray()

@@ -182,6 +182,7 @@ Partial Public Class UsrViewTaskList
 
     Private Sub AddHandlersToolbar()
         RemoveHandlersToolbar()
+        AddHandler uiTaskListToolbarExtended.Resize, AddressOf uiTaskListToolbar_Resize
     End Sub
     Private Sub RemoveHandlersToolbar()
         RemoveHandler uiTaskListToolbarExtended.Resize, AddressOf uiTaskListToolbar_Resize
@@ -395,8 +396,9 @@ Partial Public Class UsrViewTaskList
             Dim frmSelectColumns As New frmSelectColumnsTaskList(HostApplication, HostFramework, Me.usrGridEXActivities.GridExActivities, EntityNameProject, Nothing)
             frmSelectColumns.pnlOptionsVisible = False
             frmSelectColumns.btnOptionsVisible = False
-            If frmSelectColumns.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            Dim lCancelled As Boolean = frmSelectColumns.ShowDialog() = Windows.Forms.DialogResult.Cancel
             Me.usrGridEXActivities.GridEXAddHandlers()
+            If lCancelled Then Exit Sub
             RefreshTaskListPlus()
         Catch ex As Exception
             LogError.Write(ex, System.Reflection.MethodInfo.GetCurrentMethod().Name)

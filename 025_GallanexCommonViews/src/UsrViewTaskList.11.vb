@@ -222,6 +222,7 @@ Partial Public Class UsrViewTaskList
 
     Private Sub AddHandlersToolbar()
         RemoveHandlersToolbar()
+        AddHandler uiTaskListToolbarExtended.Resize, AddressOf uiTaskListToolbar_Resize
 
     End Sub
 
@@ -463,6 +464,8 @@ Partial Public Class UsrViewTaskList
             If FieldForm.ShowDialog <> DialogResult.Cancel Then
                 usrGridEXActivities.GridEXAddHandlers()
                 RefreshTaskListPlus()
+            Else
+                usrGridEXActivities.GridEXAddHandlers()
             End If
         Catch ex As Exception
             LogError.Write(ex, "GridExShowFields")
