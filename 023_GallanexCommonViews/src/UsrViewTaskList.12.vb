@@ -392,7 +392,7 @@ Partial Public Class UsrViewTaskList
     Private Sub GridEXTypes_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXTypes.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
 
-            Select Case Me.usrGridEXActivities.GridExActivities.HitTest(e.X, e.Y)
+            Select Case GridEXTypes.HitTest(e.X, e.Y)
                 Case Janus.Windows.GridEX.GridArea.ColumnHeader
                     Exit Sub
                 Case Janus.Windows.GridEX.GridArea.GroupByBox

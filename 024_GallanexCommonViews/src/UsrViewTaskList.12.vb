@@ -403,8 +403,7 @@ Partial Public Class UsrViewTaskList
 #Region "GridEXTypes"
     Private Sub GridEXTypes_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXTypes.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' The hit test runs on the activities grid, using coordinates from this grid.
-            Dim g As Janus.Windows.GridEX.GridEX = Me.usrGridEXActivities.GridExActivities
+            Dim g As Janus.Windows.GridEX.GridEX = GridEXTypes
             Dim ga As Janus.Windows.GridEX.GridArea = g.HitTest(e.X, e.Y)
 
 

@@ -350,9 +350,7 @@ Partial Public Class UsrViewTaskList
     Private Sub GridEXTypes_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXTypes.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
 
-            ' This hit test is made on the activities grid, not on GridEXTypes. The header and
-            ' group-by checks use that grid's areas.
-            Dim ga As GridArea = Me.usrGridEXActivities.GridExActivities.HitTest(e.X, e.Y)
+            Dim ga As GridArea = GridEXTypes.HitTest(e.X, e.Y)
             If ga = GridArea.ColumnHeader Then Return
             If ga = GridArea.GroupByBox Then Return
             Me.mnuSelectAll.Enabled = Janus.Windows.UI.InheritableBoolean.True
