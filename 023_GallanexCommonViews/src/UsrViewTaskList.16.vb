@@ -33,7 +33,7 @@ Partial Public Class UsrViewTaskList
             Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
 
             ' A missing manager means the extended activity table is not in this database.
-            ' Whatever the user answers, the merge below still runs.
+            ' The merge stops unless the user enables tracking and the install succeeds.
             If oGallanexActivityManager Is Nothing Then
                 If MessageBox.Show("Project tracking is not enabled in this database. Please enable project tracking before creating documents" & Chr(13) & _
                  Chr(13) & Chr(13) & _
@@ -55,9 +55,12 @@ Partial Public Class UsrViewTaskList
                         ' Reload so the newly installed tracking table is part of the
                         ' available views.
                         AvailViewsDataTable = Preferences.LoadModulesDataSet(HostFramework)
+                    Else
+                        Exit Sub
                     End If
 
-
+                Else
+                    Exit Sub
                 End If
 
             End If
@@ -151,6 +154,7 @@ Partial Public Class UsrViewTaskList
                     ' Each dialog is modal, so activities are merged one at a time in
                     ' selection order.
                     oDialogPrintEntity.ShowDialog()
+                    oDialogPrintEntity.Dispose()
                 Else
                     If usrGridEXActivities.GridExActivities.SelectedItems.Count = 0 Then
                         MessageBox.Show("Please select a row from the list to merge into the template.", "Gallanex.UI.Impact.v12", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -172,6 +176,7 @@ Partial Public Class UsrViewTaskList
 
         Catch ex As Exception
             ' Errors are only logged, and no message is shown to the user.
+            If Not oProgressBar Is Nothing Then oProgressBar.Close()
             LogError.Write(ex, "MergeDocument")
         End Try
     End Sub
@@ -208,12 +213,12 @@ Partial Public Class UsrViewTaskList
             For Each Row As Janus.Windows.GridEX.GridEXRow In rows
                 If Row.RowType = Janus.Windows.GridEX.RowType.GroupHeader Then
                     'Record current group state:
-                    If state.ContainsKey(Row.GroupCaption.Substring(0, Row.GroupCaption.IndexOf("("))) Then
+                    If state.ContainsKey(GroupStateKey(Row.GroupCaption)) Then
                         ' When two headers give the same key, the later row's expanded state
                         ' replaces the earlier one.
-                        state(Row.GroupCaption.Substring(0, Row.GroupCaption.IndexOf("("))) = Row.Expanded
+                        state(GroupStateKey(Row.GroupCaption)) = Row.Expanded
                     Else
-                        state.Add(Row.GroupCaption.Substring(0, Row.GroupCaption.IndexOf("(")), Row.Expanded)
+                        state.Add(GroupStateKey(Row.GroupCaption), Row.Expanded)
                     End If
                 End If
             Next Row
@@ -230,8 +235,8 @@ Partial Public Class UsrViewTaskList
 
             For Each Row As Janus.Windows.GridEX.GridEXRow In rows
                 If Row.RowType = Janus.Windows.GridEX.RowType.GroupHeader Then
-                    If state.ContainsKey(Row.GroupCaption.Substring(0, Row.GroupCaption.IndexOf("("))) Then
-                        Row.Expanded = CBool(state(Row.GroupCaption.Substring(0, Row.GroupCaption.IndexOf("("))))
+                    If state.ContainsKey(GroupStateKey(Row.GroupCaption)) Then
+                        Row.Expanded = CBool(state(GroupStateKey(Row.GroupCaption)))
                     Else
                         ' Headers with no saved key are collapsed, so groups that appear after
                         ' the save start closed.
@@ -243,6 +248,12 @@ Partial Public Class UsrViewTaskList
             LogError.Write(ex, "SetGroupStates")
         End Try
     End Sub
+    Private Function GroupStateKey(ByVal caption As String) As String
+        Dim pos As Integer = caption.LastIndexOf("(")
+        If pos < 0 Then Return caption
+        Return caption.Substring(0, pos)
+    End Function
+
     Private Sub RestoreGroupsState(ByVal GridEX As Janus.Windows.GridEX.GridEX)
         Try
             If GridEX.RootTable.Groups.Count = 0 Then
