@@ -495,7 +495,7 @@ Public ReadOnly Property isCalendarToolkitInstalled() As Boolean
     End Property
     Friend ReadOnly Property RecordGUIDColumnKey() As String
         Get
-            If _RecordGUIDColumnKey = String.Empty Then
+            If _RecordGUIDColumnKey = String.Empty AndAlso Not IsNothing(EntityManagerExtended) Then
                 _RecordGUIDColumnKey = EntityManagerExtended.ManagedEntity.Name & " " & EntityManagerExtended.ManagedEntity.Name & "ID"
             End If
             Return _RecordGUIDColumnKey

@@ -340,9 +340,8 @@ Partial Public Class UsrViewTaskList
     Friend ReadOnly Property RecordGUIDColumnKey() As String
         Get
             ' This is computed once, like PositionInListColumnKey. For an entity named "Ext" it
-            ' gives "Ext ExtID". It needs EntityManagerExtended to be non-Nothing on that first
-            ' access, because ManagedEntity is read from it directly.
-            If Me._RecordGUIDColumnKey = String.Empty Then
+            ' gives "Ext ExtID". Without EntityManagerExtended it stays empty.
+            If Me._RecordGUIDColumnKey = String.Empty AndAlso Me.EntityManagerExtended IsNot Nothing Then
                 Me._RecordGUIDColumnKey = Me.EntityManagerExtended.ManagedEntity.Name & " " & Me.EntityManagerExtended.ManagedEntity.Name & "ID"
             End If
             Return Me._RecordGUIDColumnKey

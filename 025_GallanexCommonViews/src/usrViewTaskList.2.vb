@@ -339,9 +339,8 @@ Partial Public Class UsrViewTaskList
 	Private _RecordGUIDColumnKey As String = String.Empty
 	Friend ReadOnly Property RecordGUIDColumnKey() As String
 		Get
-			If _RecordGUIDColumnKey = String.Empty Then
-				' This requires EntityManagerExtended to be non-Nothing on first read. The entity
-				' name appears twice, so "Task" gives "Task TaskID".
+			If _RecordGUIDColumnKey = String.Empty AndAlso Not IsNothing(EntityManagerExtended) Then
+				' The entity name appears twice, so "Task" gives "Task TaskID".
 				_RecordGUIDColumnKey = EntityManagerExtended.ManagedEntity.Name & " " & EntityManagerExtended.ManagedEntity.Name & "ID"
 			End If
 			Return _RecordGUIDColumnKey
