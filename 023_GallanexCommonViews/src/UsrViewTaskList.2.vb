@@ -56,10 +56,15 @@ Partial Public Class UsrViewTaskList
                 If Not Computer.FolderExists(PreferencesTLP.AppLayoutFolder) Then System.IO.Directory.CreateDirectory(PreferencesTLP.AppLayoutFolder)
                 ' Default lookups are created only when the lookup folder itself is missing. An
                 ' existing but empty folder gets none. If CreateDefaultLookups fails after the
-                ' folder is created, it is not retried on a later start.
+                ' folder is created, the folder is removed so a later start tries again.
                 If Not Computer.FolderExists(PreferencesTLP.AppLookupFolder) Then
                     System.IO.Directory.CreateDirectory(PreferencesTLP.AppLookupFolder)
-                    CreateDefaultLookups()
+                    Try
+                        CreateDefaultLookups()
+                    Catch
+                        System.IO.Directory.Delete(PreferencesTLP.AppLookupFolder, True)
+                        Throw
+                    End Try
                 End If
             Catch ex As Exception
                 LogError.Write(ex, "CreateDefaultLookups - " & PreferencesTLP.AppLayoutFolder)

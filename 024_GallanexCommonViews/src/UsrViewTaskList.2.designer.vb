@@ -55,7 +55,12 @@ Partial Class UsrViewTaskList
                 End If
                 If Not Gallanex.Common.Utilities.Computer.FolderExists(PreferencesTLP.AppLookupFolder) Then
                     System.IO.Directory.CreateDirectory(PreferencesTLP.AppLookupFolder)
-                    CreateDefaultLookups()
+                    Try
+                        CreateDefaultLookups()
+                    Catch
+                        System.IO.Directory.Delete(PreferencesTLP.AppLookupFolder, True)
+                        Throw
+                    End Try
                 End If
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "CreateDefaultLookups - " & PreferencesTLP.AppLayoutFolder)

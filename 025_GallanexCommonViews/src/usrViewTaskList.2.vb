@@ -470,10 +470,16 @@ Partial Public Class UsrViewTaskList
 					System.IO.Directory.CreateDirectory(PreferencesTLP.AppLayoutFolder)
 				End If
 				' Default lookups are created only when the lookup folder itself is missing. An
-				' existing folder with missing files is not refilled.
+				' existing folder with missing files is not refilled. If CreateDefaultLookups fails, the
+				' folder is removed so a later start tries again.
 				If Not Gallanex.Common.Utilities.Computer.FolderExists(PreferencesTLP.AppLookupFolder) Then
 					System.IO.Directory.CreateDirectory(PreferencesTLP.AppLookupFolder)
-					CreateDefaultLookups()
+					Try
+						CreateDefaultLookups()
+					Catch
+						System.IO.Directory.Delete(PreferencesTLP.AppLookupFolder, True)
+						Throw
+					End Try
 				End If
 			Catch ex As Exception
 				Gallanex.Common.Utilities.LogError.Write(ex, "CreateDefaultLookups - " & PreferencesTLP.AppLayoutFolder)
