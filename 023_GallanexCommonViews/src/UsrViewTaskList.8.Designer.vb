@@ -29,7 +29,7 @@ Partial Public Class UsrViewTaskList
 
     Private Sub RemoveHostAppplicationHandlersAll()
         RemoveHostAppplicationHandlers()
-        If Not HostFramework Is Nothing Then
+        If Not HostApplication Is Nothing Then
             RemoveHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
             RemoveHandler HostApplication.AfterLogon, AddressOf HostApplicationAfterLogon
         End If
@@ -171,7 +171,7 @@ Partial Public Class UsrViewTaskList
             End If
 
 
-            PreferencesTLP.xmlFileNameCurrentLayout(EntityViewMode) = PreferencesTLP.GetValue("CurrentLayout")
+            PreferencesTLP.xmlFileNameCurrentLayout(EntityViewMode.ToString()) = PreferencesTLP.GetValue("CurrentLayout")
             Gallanex.Common.GridEx.GridExFunctions.GridExLoadLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(EntityViewMode.ToString()), String.Empty, usrGridEXActivities.GridExActivities, HostFramework, String.Empty, ACTData.ACTTableName.Task, EntityManagerProject)
 
             PreferencesTLP.xmlFileNameTaskPriorities = PreferencesTLP.AppLookupFolder & HostFramework.CurrentDatabase & "\TaskPriorities.xml"
@@ -236,6 +236,7 @@ Partial Public Class UsrViewTaskList
             GridExFunctions.GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(EntityViewMode.ToString()), usrGridEXActivities.GridExActivities, ApplicationMode)
             Return True
         Catch ex As Exception
+            LogError.Write(ex, "usrTaskListView:SavePreferences")
             Return False
         End Try
     End Function

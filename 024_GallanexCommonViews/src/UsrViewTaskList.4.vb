@@ -350,10 +350,10 @@ Partial Public Class UsrViewTaskList
             End If
             ' The current layout name comes from the stored "CurrentLayout" value. The same file
             ' is then loaded into both the activities grid and the invitations grid.
-            PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode) = PreferencesTLP.GetValue("CurrentLayout")
+            PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString) = PreferencesTLP.GetValue("CurrentLayout")
             GridExFunctions.GridExLoadLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), String.Empty, usrGridEXActivities.GridExActivities, Me.HostFramework, String.Empty, ACTData.ACTTableName.ActTableNameActivityChild, Me.EntityManagerProject)
 
-            GridExFunctions.GridExLoadLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode), String.Empty, Me.usrGridEXInvitations.GridEX_Invitations, Me.HostFramework, String.Empty, ACTData.ACTTableName.ActTableNameActivityChild, Me.EntityManagerProject)
+            GridExFunctions.GridExLoadLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), String.Empty, Me.usrGridEXInvitations.GridEX_Invitations, Me.HostFramework, String.Empty, ACTData.ACTTableName.ActTableNameActivityChild, Me.EntityManagerProject)
 
 
             PreferencesTLP.xmlFileNameTaskPriorities = PreferencesTLP.AppLookupFolder & HostFramework.CurrentDatabase & "\TaskPriorities.xml"
@@ -398,7 +398,7 @@ Partial Public Class UsrViewTaskList
         Return SavePreferences()
     End Function
     ''' <summary>
-    ''' Any exception is swallowed and reported only as False. The panel layout is written before
+    ''' Any exception is logged and reported as False. The panel layout is written before
     ''' the grid layout, so a grid failure can leave the panel saved but not the grid.
     ''' </summary>
     Private Function SavePreferences() As Boolean
@@ -410,6 +410,7 @@ Partial Public Class UsrViewTaskList
             Return True
 
         Catch ex As Exception
+            LogError.Write(ex, "usrTaskListView:SavePreferences")
             Return False
 
         End Try

@@ -73,7 +73,7 @@ Partial Public Class UsrViewTaskList
     ''' </summary>
     Private Sub RemoveHostAppplicationHandlersAll()
         RemoveHostAppplicationHandlers()
-        If HostFramework IsNot Nothing Then
+        If HostApplication IsNot Nothing Then
             RemoveHandler HostApplication.CurrentContactChanged, AddressOf RefreshTaskListDetailsView
             RemoveHandler HostApplication.CurrentCompanyChanged, AddressOf RefreshTaskListDetailsView
             RemoveHandler HostApplication.CurrentGroupChanged, AddressOf RefreshTaskListDetailsView
@@ -299,7 +299,7 @@ Partial Public Class UsrViewTaskList
             End If
             ' The layout name comes from the stored CurrentLayout value and is loaded onto the
             ' grid.
-            PreferencesTLP.xmlFileNameCurrentLayout(CStr(Me.EntityViewMode)) = PreferencesTLP.GetValue("CurrentLayout")
+            PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString) = PreferencesTLP.GetValue("CurrentLayout")
             GridExLoadLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), "", usrGridEXActivities.GridExActivities, Me.HostFramework, "", Gallanex.Common.Classes.ACTData.ACTTableName.ACTUALACTIVITY, EntityManagerProject)
 
             PreferencesTLP.xmlFileNameTaskPriorities = PreferencesTLP.AppLookupFolder & HostFramework.CurrentDatabase & "\TaskPriorities.xml"
@@ -382,8 +382,7 @@ Partial Public Class UsrViewTaskList
 
     ''' <summary>
     ''' Saves the panel layout and the current grid layout, each keyed by EntityViewMode so
-    ''' every view mode keeps its own. Any exception returns False without logging, so callers
-    ''' learn of a failure only from the result.
+    ''' every view mode keeps its own. Any exception is logged and returns False.
     ''' </summary>
     Private Function SavePreferences() As Boolean
         Try
@@ -394,6 +393,7 @@ Partial Public Class UsrViewTaskList
 
             Return True
         Catch ex As Exception
+            LogError.Write(ex, "usrTaskListView:SavePreferences")
             Return False
         End Try
     End Function
