@@ -265,7 +265,9 @@ Partial Public Class UsrViewTaskList
 
     Private Sub mnuACT_viewToolbar_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuACT_viewToolbar.Click
         Try
-            CType(Me.uiTaskListToolbarExtended, System.Windows.Forms.Control).Visible = True
+            Dim tbVisible As Boolean = PreferencesTLP.GetValue("Toolbar.Visible") <> "TRUE"
+            CType(Me.uiTaskListToolbarExtended, System.Windows.Forms.Control).Visible = tbVisible
+            PreferencesTLP.SetValue("Toolbar.Visible", If(tbVisible, "TRUE", "FALSE"))
         Catch ex As Exception
             LogError.Write(ex, "mnuACT_viewToolbar_Click")
         End Try
@@ -446,8 +448,9 @@ Partial Public Class UsrViewTaskList
         ContextMenuACT.Close()
         Try
             RemoveHostAppplicationHandlers()
-            Dim AC As New frmActivitesMultiple(HostApplication, HostFramework)
-            AC.ShowDialog()
+            Using AC As New frmActivitesMultiple(HostApplication, HostFramework)
+                AC.ShowDialog()
+            End Using
             AddHostAppplicationHandlers()
             RefreshTaskList()
         Catch ex As System.Exception

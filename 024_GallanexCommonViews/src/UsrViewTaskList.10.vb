@@ -246,7 +246,9 @@ Partial Public Class UsrViewTaskList
 
     Private Sub mnuACT_viewToolbar_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuACT_viewToolbar.Click
         Try
-            uiTaskListToolbarExtended.Visible = True
+            Dim tbVisible As Boolean = PreferencesTLP.GetValue("Toolbar.Visible") <> "TRUE"
+            uiTaskListToolbarExtended.Visible = tbVisible
+            PreferencesTLP.SetValue("Toolbar.Visible", If(tbVisible, "TRUE", "FALSE"))
         Catch ex As Exception
             LogError.Write(ex, "mnuACT_viewToolbar_Click")
         End Try
@@ -373,6 +375,7 @@ Partial Public Class UsrViewTaskList
 
             Dim frmMultiple As New frmActivitesMultiple(HostApplication, HostFramework)
             frmMultiple.ShowDialog()
+            frmMultiple.Dispose()
 
             AddHostAppplicationHandlers()
             RefreshTaskList()

@@ -202,7 +202,9 @@ Partial Public Class UsrViewTaskList
 
    Private Sub mnuACT_viewToolbar_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuACT_viewToolbar.Click
       Try
-         uiTaskListToolbarExtended.Visible = True
+         Dim tbVisible As Boolean = PreferencesTLP.GetValue("Toolbar.Visible") <> "TRUE"
+         uiTaskListToolbarExtended.Visible = tbVisible
+         PreferencesTLP.SetValue("Toolbar.Visible", If(tbVisible, "TRUE", "FALSE"))
       Catch ex As Exception
          LogError.Write(ex, "mnuACT_viewToolbar_Click")
       End Try

@@ -637,6 +637,7 @@ Partial Public Class usrViewGeneric
 			Dim f As New frmActivitesMultiple(HostApplication, HostFramework)
 
 			f.ShowDialog()
+			f.Dispose()
 
 			AddHostAppplicationHandlers()
 
