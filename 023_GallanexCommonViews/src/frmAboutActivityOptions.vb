@@ -97,6 +97,7 @@ Public Class frmAboutActivityOptions
             ' match the list items.
             coACTIVITY.CompareTarget = Janus.Windows.GridEX.ColumnCompareTarget.UseEditValue
             Dim vl As Janus.Windows.GridEX.GridEXValueListItemCollection = coACTIVITY.ValueList
+            vl.Clear()
             For Each activityType As ActivityType In Me.HostFramework.Activities.GetActivityTypes(False)
                 vl.Add(New Janus.Windows.GridEX.GridEXValueListItem(activityType.Name, activityType.Name))
             Next
@@ -107,6 +108,7 @@ Public Class frmAboutActivityOptions
             coDurationType.EditType = Janus.Windows.GridEX.EditType.DropDownList
             coDurationType.CompareTarget = Janus.Windows.GridEX.ColumnCompareTarget.UseEditValue
             Dim vlDurationType As Janus.Windows.GridEX.GridEXValueListItemCollection = coDurationType.ValueList
+            vlDurationType.Clear()
             vlDurationType.Add(New Janus.Windows.GridEX.GridEXValueListItem(0, "Activity duration"))
             vlDurationType.Add(New Janus.Windows.GridEX.GridEXValueListItem(1, "Matching field value"))
 
