@@ -107,12 +107,14 @@ Public Class frmAboutAutomation
         Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
         Dim frmAdditionalUserInfo As New frmEmailAssistLight(HostApplication, HostFramework, Preferences)
         frmAdditionalUserInfo.ShowDialog()
+        frmAdditionalUserInfo.Dispose()
     End Sub
 
 
     Private Sub btnEmailAuto_Click(sender As Object, e As EventArgs) Handles btnEmailAuto.Click
         Dim frmAdditionalUserInfo As New frmEmailTemplates(HostApplication, HostFramework, Preferences)
         frmAdditionalUserInfo.ShowDialog()
+        frmAdditionalUserInfo.Dispose()
     End Sub
 
 
