@@ -397,7 +397,7 @@ Partial Public Class frmAboutImpact
             HasCompany = (Act.Framework.CustomEntities.ParentEntity.Companies And CType(desc.ParentEntity, Act.Framework.CustomEntities.ParentEntity)) = Act.Framework.CustomEntities.ParentEntity.Companies
             HasGroup = (Act.Framework.CustomEntities.ParentEntity.Groups And CType(desc.ParentEntity, Act.Framework.CustomEntities.ParentEntity)) = Act.Framework.CustomEntities.ParentEntity.Groups
             HasOpps = (Act.Framework.CustomEntities.ParentEntity.Opportunities And CType(desc.ParentEntity, Act.Framework.CustomEntities.ParentEntity)) = Act.Framework.CustomEntities.ParentEntity.Opportunities
-            dt.Rows.Add(st.ToString(), False, String.Empty, HasContacts, HasCompany, HasGroup, HasOpps)
+            dt.Rows.Add(st.ToString(), False, st.ToString(), HasContacts, HasCompany, HasGroup, HasOpps)
           Else
             dt.Rows.Add(st.ToString(), True, st.ToString(), True, True, True, True)
           End If

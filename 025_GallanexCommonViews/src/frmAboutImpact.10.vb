@@ -196,7 +196,7 @@ Partial Public Class frmAboutImpact
                         Dim AddtoCompanies As Boolean = ((tmpCustomDescriptors.ParentEntity And 4) = 4)
                         Dim AddtoGroups As Boolean = ((tmpCustomDescriptors.ParentEntity And 2) = 2)
                         Dim AddtoOpportunities As Boolean = ((tmpCustomDescriptors.ParentEntity And 8) = 8)
-                        customTable.Rows.Add(tablename.ToString, False, "", AddtoContacts, AddtoCompanies, AddtoGroups, AddtoOpportunities)
+                        customTable.Rows.Add(tablename.ToString, False, tablename.ToString, AddtoContacts, AddtoCompanies, AddtoGroups, AddtoOpportunities)
                     Else
                         customTable.Rows.Add(tablename.ToString, True, tablename.ToString, True, True, True, True)
                     End If
