@@ -364,15 +364,15 @@ Partial Public Class frmAboutImpact
             Next
 
             ' The same fallback applies to results: if the saved history name is not offered for
-            ' the chosen type, the first result is selected instead.
-            If cboResults1.SelectedIndex = -1 Then cboResults1.SelectedIndex = 0
-            If cboResults2.SelectedIndex = -1 Then cboResults2.SelectedIndex = 0
-            If cboResults3.SelectedIndex = -1 Then cboResults3.SelectedIndex = 0
-            If cboResults4.SelectedIndex = -1 Then cboResults4.SelectedIndex = 0
-            If cboResults5.SelectedIndex = -1 Then cboResults5.SelectedIndex = 0
-            If cboResults6.SelectedIndex = -1 Then cboResults6.SelectedIndex = 0
-            If cboResults7.SelectedIndex = -1 Then cboResults7.SelectedIndex = 0
-            If cboResults8.SelectedIndex = -1 Then cboResults8.SelectedIndex = 0
+            ' the chosen type, the first result, if any, is selected instead.
+            If cboResults1.SelectedIndex = -1 AndAlso cboResults1.Items.Count > 0 Then cboResults1.SelectedIndex = 0
+            If cboResults2.SelectedIndex = -1 AndAlso cboResults2.Items.Count > 0 Then cboResults2.SelectedIndex = 0
+            If cboResults3.SelectedIndex = -1 AndAlso cboResults3.Items.Count > 0 Then cboResults3.SelectedIndex = 0
+            If cboResults4.SelectedIndex = -1 AndAlso cboResults4.Items.Count > 0 Then cboResults4.SelectedIndex = 0
+            If cboResults5.SelectedIndex = -1 AndAlso cboResults5.Items.Count > 0 Then cboResults5.SelectedIndex = 0
+            If cboResults6.SelectedIndex = -1 AndAlso cboResults6.Items.Count > 0 Then cboResults6.SelectedIndex = 0
+            If cboResults7.SelectedIndex = -1 AndAlso cboResults7.Items.Count > 0 Then cboResults7.SelectedIndex = 0
+            If cboResults8.SelectedIndex = -1 AndAlso cboResults8.Items.Count > 0 Then cboResults8.SelectedIndex = 0
 
 
             ' Only the exact text "TRUE" ticks the box. Any other value leaves the checkbox in
