@@ -404,7 +404,7 @@ Partial Public Class frmAboutImpact
                 Case "ProcessStart"
                     cboRunReportMode.SelectedIndex = 3
                 Case "ProcessStartAdmin"
-                    cboRunReportMode.SelectedIndex = 2
+                    cboRunReportMode.SelectedIndex = 4
                 Case Else
                     cboRunReportMode.SelectedIndex = 0
             End Select
