@@ -9,6 +9,8 @@ Partial Public Class frmAboutImpact
 
 #Region " Custom Objects "
 
+  Private viewImageList As ImageList
+
 #End Region
 
 #End Region
@@ -24,45 +26,45 @@ Partial Public Class frmAboutImpact
     Try
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Contact.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Contact.jpg", IO.FileMode.Open)
-          btnImageContact.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Contact.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageContact.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "company.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "company.jpg", IO.FileMode.Open)
-          btnImageCompany.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "company.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageCompany.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "group.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "group.jpg", IO.FileMode.Open)
-          btnImageGroup.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "group.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageGroup.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "opportunity.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "opportunity.jpg", IO.FileMode.Open)
-          btnImageOpp.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "opportunity.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageOpp.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "calendar.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "calendar.jpg", IO.FileMode.Open)
-          btnImageCalender.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "calendar.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageCalender.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Activity.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Activity.jpg", IO.FileMode.Open)
-          btnImageTask.ImageOptions.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & "Activity.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          btnImageTask.ImageOptions.Image = CopyImage(fsWorkgroup)
         End Using
       End If
 
 
       If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Impact\" & "TopLeftLogo.jpg") Then
-        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Impact\" & "TopLeftLogo.jpg", IO.FileMode.Open)
-          pictureTopLeftLogo.Image = Image.FromStream(fsWorkgroup)
+        Using fsWorkgroup As New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Impact\" & "TopLeftLogo.jpg", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+          pictureTopLeftLogo.Image = CopyImage(fsWorkgroup)
         End Using
       Else
         ' The logo is cleared so a previous one doesn't stay shown. A missing button image leaves
@@ -79,6 +81,8 @@ Partial Public Class frmAboutImpact
       imageList1.ImageSize = New System.Drawing.Size(32, 32)
 
       lbVisible.ImageList = imageList1
+      If viewImageList IsNot Nothing Then viewImageList.Dispose()
+      viewImageList = imageList1
       Dim AvailViews As ModuleOptions.AvailViewsRow
 
       For Each AvailViews In AvailViewsDataTable.Rows
@@ -93,12 +97,12 @@ Partial Public Class frmAboutImpact
               ' missing from the list and the loop goes on.
               Try
                 If Not Computer.FileInUse(imageFileName) Then
-                  Using fsWorkgroupOtherViews As New IO.FileStream(imageFileName, IO.FileMode.Open)
+                  Using fsWorkgroupOtherViews As New IO.FileStream(imageFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
 
                     ' The image is added just before the item, so Images.Count - 1 is its index.
                     ' With three images already loaded, the new one is index 3. The full path is
                     ' the key.
-                    imageList1.Images.Add(imageFileName, Image.FromStream(fsWorkgroupOtherViews))
+                    imageList1.Images.Add(imageFileName, CopyImage(fsWorkgroupOtherViews))
 
                   End Using
                   lbVisible.Items.Add(AvailViews.ViewCustomTableDisplayName, imageList1.Images.Count - 1)
@@ -139,6 +143,12 @@ Partial Public Class frmAboutImpact
       LogError.Write(ex, "LoadViewImages")
     End Try
   End Sub
+
+  Private Shared Function CopyImage(source As IO.Stream) As Image
+    Using streamImage As Image = Image.FromStream(source)
+      Return New Bitmap(streamImage)
+    End Using
+  End Function
 
 
 End Class

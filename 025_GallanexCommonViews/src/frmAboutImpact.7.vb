@@ -275,7 +275,7 @@ Partial Public Class frmAboutImpact
                     If System.IO.File.Exists(file) = True Then
                         ' The stream is closed when the Using block ends. Any failure to read
                         ' the file is ignored, and the default bitmap stays in place.
-                        Using fs = New System.IO.FileStream(path, System.IO.FileMode.Open)
+                        Using fs = New System.IO.FileStream(path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                             Me.GridEXCustomTables.GetRow.Cells("img").Image = Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Image.FromStream(fs), System.Drawing.Bitmap))
                         End Using
                     End If
