@@ -60,7 +60,7 @@ Partial Public Class frmAboutImpact
     Private Sub SavePreferences()
         ' Any exception outside the inner Try blocks skips every later step, including
         ' TabIndicatorSaveRow, the PreferencesSaved event and the web preference files. The outer
-        ' handler only logs it, so the user gets no message.
+        ' handler logs it and shows its message to the user.
         Try
             ' These three keys start with the current database name, so each database keeps its
             ' own tab switches. Boolean.ToString gives "True" or "False", and ToUpper turns that
@@ -410,10 +410,10 @@ Partial Public Class frmAboutImpact
                 ' folder, for example "<workgroup>\Gallanex\Impact\Users\<ID>.pref".
                 Dim pathPrefernece As String = HostFramework.SupplementalFileManager.Workgroup.Path & "\Gallanex\Impact\Users\"
                 Preferences.SaveWebPreferences(pathPrefernece & HostFramework.Contacts.GetMyRecord().ID.ToString & ".pref")
-                If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord().ID).Role = HostFramework.Roles.Role_Administrator = False Then
+                If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord().ID).Role = HostFramework.Roles.Role_Administrator Then
                     Preferences.SaveWebPreferences(pathPrefernece & "Role_Administrator.pref")
                 End If
-                If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord().ID).Role = HostFramework.Roles.Role_Manager = False Then
+                If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord().ID).Role = HostFramework.Roles.Role_Manager Then
                     Preferences.SaveWebPreferences(pathPrefernece & "Role_Manager.pref")
                 End If
             Catch ex As Exception
@@ -432,6 +432,7 @@ Partial Public Class frmAboutImpact
             System.Windows.Forms.Cursor.Current = tmpCursor
         Catch ex As Exception
             LogError.Write(ex, "SavePreferences")
+            MessageBox.Show(ex.Message, "Preferences", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region

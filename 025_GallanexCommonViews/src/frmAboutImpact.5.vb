@@ -286,6 +286,7 @@ Partial Public Class frmAboutImpact
             Windows.Forms.Cursor.Current = appOldCursor
         Catch ex As Exception
             LogError.Write(ex, "SavePreferences")
+            MessageBox.Show(ex.Message, "Preferences", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
