@@ -335,7 +335,13 @@ Partial Public Class frmAboutImpact
 
                 ' Removal and save happen together, so the stored preferences never keep a deleted
                 ' automation.
-                dsAutomationFunctions.Tables(0).Rows.Remove(dr)
+                Dim drTarget As DataRow = dr
+                If dr.Table IsNot dsAutomationFunctions.Tables(0) Then
+                    For Each r As DataRow In dsAutomationFunctions.Tables(0).Rows
+                        If r("ID").Equals(dr("ID")) AndAlso r("Action_Name").Equals(dr("Action_Name")) Then drTarget = r : Exit For
+                    Next
+                End If
+                dsAutomationFunctions.Tables(0).Rows.Remove(drTarget)
                 Preferences.SaveAutomationDataSet(Me.dsAutomationFunctions, "")
 
 
