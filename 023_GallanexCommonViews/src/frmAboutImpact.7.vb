@@ -320,12 +320,21 @@ Partial Public Class frmAboutImpact
 
             'enable/disable
             If GridEXActivityTypesEdit.GetRow.IsChecked = False Then
-                ' This flips only the row's check mark. Enabled and isEnabled are written by the
-                ' CellValueChanged and DoubleClick handlers.
+                ' This flips the row's check mark. Enabled and isEnabled are then written below,
+                ' the same way the CellValueChanged and DoubleClick handlers do.
                 GridEXActivityTypesEdit.GetRow.IsChecked = True
             Else
                 GridEXActivityTypesEdit.GetRow.IsChecked = False
             End If
+
+            Dim mychecked As Boolean = GridEXActivityTypesEdit.GetRow.IsChecked
+            Dim svalue As String = GridEXActivityTypesEdit.GetRow.DataRow.Key
+            CType(GridEXActivityTypesEdit.GetRow.DataRow, Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition).Enabled = mychecked
+            For Each dr As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
+                If dr.Item("Column2") Is System.DBNull.Value = False Then
+                    If CStr(dr.Item("Column2")) = svalue Then dr.Item("isEnabled") = mychecked
+                End If
+            Next
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "uiBtnActivityUseEnhanced_Click")

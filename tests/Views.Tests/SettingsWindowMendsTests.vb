@@ -1,0 +1,66 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Gallanex.Common.Classes
+Imports Gallanex.Common.Utilities
+Imports Gallanex.Common.Views
+Imports Xunit
+
+''' <summary>
+''' The settings window (frmAboutImpact, made with the constructor the Impact plug-in calls) and the panels it opens,
+''' on the sample database logged on as Alex Reed.
+''' </summary>
+Public Class SettingsWindowMendsTests
+
+    Private Shared Function LogOn() As Act.UI.ActApplication
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(SettingsWindowMendsTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Return App
+    End Function
+
+    Private Shared Function Folder() As String
+        Return Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+    End Function
+
+    ''' <summary>
+    ''' The settings window's "use enhanced" button on an activity type that doesn't use the enhanced edit form: the
+    ''' type is ticked and noted as enabled in the rules the window saves (the tick set in code raises no cell event).
+    ''' </summary>
+    <Fact>
+    Public Sub UseEnhancedEnablesTheSelectedActivityTypesRule()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Workgroup As String = App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString()
+            Dim Prefs As String = Folder()
+            Dim Preferences As New Preferences_Impact(Prefs, Workgroup)
+            Dim View As Func(Of String, Preferences_View) = Function(Name) New Preferences_View(Prefs, Workgroup, "Sample", Name, False, String.Empty)
+            Using Settings As New frmAboutImpact(App, App.ActFramework, Nothing, Nothing, GallanexEnumorators.ProductMode.Impact, GallanexEnumorators.ApplicationMode.Designer, GallanexEnumorators.PluginMode.Impact, String.Empty, String.Empty,
+                                                 Preferences, View("CONTACT"), View("GROUP"), View("COMPANY"), New Preferences_Calendar(Prefs, Workgroup, "Sample"), New Preferences_TaskList(Prefs, Workgroup, "Sample", String.Empty),
+                                                 New Preferences_OpportunityList(Prefs, Workgroup), View("RuntimeReports"), New Preferences_Memory(Prefs, Workgroup, "Sample"))
+                Settings.Show()
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(Settings.Controls.Find("GridEXActivityTypesEdit", True)(0), Janus.Windows.GridEX.GridEX)
+                Dim Position As Integer = Enumerable.Range(0, Grid.RowCount).First(Function(I) Not Grid.GetRow(I).IsChecked)
+                Grid.Row = Position
+                Dim Key As String = CStr(Grid.GetRow().DataRow.Key)
+
+                ' The button is on the activities' tab: that tab is shown.
+                Dim Use As Button = DirectCast(Settings.Controls.Find("uiBtnActivityUseEnhanced", True)(0), Button)
+                Dim Page As Control = Use
+                Do Until TypeOf Page Is TabPage
+                    Page = Page.Parent
+                Loop
+                DirectCast(Page.Parent, TabControl).SelectedTab = DirectCast(Page, TabPage)
+                Use.PerformClick()
+
+                Assert.True(Grid.GetRow(Position).IsChecked)
+                Dim Rule As DataRow = Settings.odsTypesEditForms.Tables("Rules").Rows.Cast(Of DataRow)().First(Function(R) CStr(R("Column2")) = Key)
+                Assert.True(CBool(Rule("isEnabled")))
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+End Class
