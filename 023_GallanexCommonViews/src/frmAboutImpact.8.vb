@@ -80,10 +80,10 @@ Partial Public Class frmAboutImpact
                     'Version=2.0.0.0, Culture=neutral, PublicKeyToken=31bf3856ad364e35' or one of its dependencies. 
                     'Access is denied.
                     'pop a messagebox asking user yes to copy to plugin folder
-                    sourceDll = "C:\Windows\Microsoft.NET\Framework\" & err.GetType.Assembly.ImageRuntimeVersion & "\" & err.FileName & ".dll"
+                    sourceDll = "C:\Windows\Microsoft.NET\Framework\" & err.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(err.FileName).Name & ".dll"
                     ' The assembly is copied beside the add-in under the Plugins folder. It is
                     ' only picked up after ACT! restarts, as the message below says.
-                    Dim destDll As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & err.FileName & ".dll"
+                    Dim destDll As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(err.FileName).Name & ".dll"
                     ' The copy is only offered when the framework file exists and no copy is in
                     ' the plugin folder yet. File.Copy without the overwrite flag would throw if
                     ' the destination already existed.
@@ -138,7 +138,7 @@ Partial Public Class frmAboutImpact
 
             Dim bTypeExists As Boolean = False
             bTypeExists = ACTData.IsGeocodingFieldsInstalledContact(Me.HostFramework, False)
-            bTypeExists = ACTData.IsGeocodingFieldsInstalledCompany(Me.HostFramework, False)
+            bTypeExists = bTypeExists AndAlso ACTData.IsGeocodingFieldsInstalledCompany(Me.HostFramework, False)
 
             ' Only the button and label text change here. The click handler runs GeocodeAddFields
             ' whatever the caption says.
@@ -292,6 +292,10 @@ Partial Public Class frmAboutImpact
 
         Catch ex As Exception
             LogError.Write(ex, "GeocodeUpdateLocal_Contact")
+            If oProgressBarDual IsNot Nothing Then
+                oProgressBarDual.Close()
+                oProgressBarDual = Nothing
+            End If
         End Try
 
     End Sub

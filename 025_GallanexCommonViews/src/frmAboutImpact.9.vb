@@ -485,6 +485,10 @@ Partial Public Class frmAboutImpact
 
         Catch ex As Exception
             LogError.Write(ex, "btnUpdategeoCodes")
+            If oProgressBarDual IsNot Nothing Then
+                oProgressBarDual.Close()
+                oProgressBarDual = Nothing
+            End If
 
         End Try
 
