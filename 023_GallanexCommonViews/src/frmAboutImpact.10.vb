@@ -406,7 +406,11 @@ Partial Public Class frmAboutImpact
         For Each row As DataRow In dt.Rows
           Dim p As ParentEntity = Nothing
 
-          p = CType(15, ParentEntity)
+          ' A table already in the database keeps its own parents; a new one gets all four.
+          If CBool(row("AddtoContacts")) Then p = p Or ParentEntity.Contact
+          If CBool(row("AddtoCompanies")) Then p = p Or ParentEntity.Company
+          If CBool(row("AddtoGroups")) Then p = p Or ParentEntity.Group
+          If CBool(row("AddtoOpportunities")) Then p = p Or ParentEntity.Opportunity
           Dim t As String = String.Empty
           'Get the TabName by removing the spaces and Proper casing
           t = Gallanex.Common.Utilities.Strings.ProperCase(CStr(row("TableName")))

@@ -459,7 +459,10 @@ Partial Public Class frmAboutImpact
                     For Each dr As DataRow In dt.Rows
 
                         Dim parentEntites As ParentEntity = 0
-                        parentEntites = ParentEntity.Contact Or ParentEntity.Company Or ParentEntity.Group Or ParentEntity.Opportunity
+                        If CBool(dr.Item("AddtoContacts")) Then parentEntites = parentEntites Or ParentEntity.Contact
+                        If CBool(dr.Item("AddtoCompanies")) Then parentEntites = parentEntites Or ParentEntity.Company
+                        If CBool(dr.Item("AddtoGroups")) Then parentEntites = parentEntites Or ParentEntity.Group
+                        If CBool(dr.Item("AddtoOpportunities")) Then parentEntites = parentEntites Or ParentEntity.Opportunity
 
 
                         Dim nameToMake As String = String.Empty
@@ -576,7 +579,7 @@ Partial Public Class frmAboutImpact
     Private Sub lstTemplates_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstTemplates.SelectedIndexChanged
         Try
             If lstTemplates.SelectedItem Is Nothing Then
-                uiBtnTemplateInstall.Enabled = True
+                uiBtnTemplateInstall.Enabled = False
                 Exit Sub
             Else
                 ' Install is disabled first, and only the project, view and report cases enable it

@@ -205,7 +205,11 @@ Partial Public Class frmAboutImpact
 
                 For Each ImportRow As DataRow In customTable.Rows
                     Dim customParent As Act.Framework.CustomEntities.ParentEntity = CType(0, Act.Framework.CustomEntities.ParentEntity)
-                    customParent = Act.Framework.CustomEntities.ParentEntity.Contacts Or Act.Framework.CustomEntities.ParentEntity.Companies Or Act.Framework.CustomEntities.ParentEntity.Groups Or Act.Framework.CustomEntities.ParentEntity.Opportunities
+                    ' A table already in the database keeps its own parents; a new one gets all four.
+                    If CBool(ImportRow("AddtoContacts")) Then customParent = customParent Or Act.Framework.CustomEntities.ParentEntity.Contacts
+                    If CBool(ImportRow("AddtoCompanies")) Then customParent = customParent Or Act.Framework.CustomEntities.ParentEntity.Companies
+                    If CBool(ImportRow("AddtoGroups")) Then customParent = customParent Or Act.Framework.CustomEntities.ParentEntity.Groups
+                    If CBool(ImportRow("AddtoOpportunities")) Then customParent = customParent Or Act.Framework.CustomEntities.ParentEntity.Opportunities
                     Dim NewTableName As String = String.Empty
                     NewTableName = Utilities.Strings.ProperCase(CStr(ImportRow("TableName")))
                     NewTableName = Utilities.Strings.StripInvalidCharacters(NewTableName)

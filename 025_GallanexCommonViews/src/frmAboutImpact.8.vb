@@ -380,9 +380,12 @@ Partial Public Class frmAboutImpact
 
                         Dim myTableParentEntity As Act.Framework.CustomEntities.ParentEntity
                         myTableParentEntity = ParentEntity.None
-                        ' The import below always receives all four parents. The Addto columns
-                        ' collected above are not read in this loop.
-                        myTableParentEntity = ParentEntity.Contact + ParentEntity.Group + ParentEntity.Company + ParentEntity.Opportunity
+                        ' The import receives the parents collected above: a table already in the
+                        ' database keeps its own, a new one gets all four.
+                        If CBool(CustomTableDatatableRow("AddtoContacts")) Then myTableParentEntity = myTableParentEntity Or ParentEntity.Contact
+                        If CBool(CustomTableDatatableRow("AddtoCompanies")) Then myTableParentEntity = myTableParentEntity Or ParentEntity.Company
+                        If CBool(CustomTableDatatableRow("AddtoGroups")) Then myTableParentEntity = myTableParentEntity Or ParentEntity.Group
+                        If CBool(CustomTableDatatableRow("AddtoOpportunities")) Then myTableParentEntity = myTableParentEntity Or ParentEntity.Opportunity
 
 
                         'Trim down the name AND make sure that you are not going to double up on the UCASE'ing
@@ -515,7 +518,7 @@ Partial Public Class frmAboutImpact
     Private Sub lstTemplates_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstTemplates.SelectedIndexChanged
         Try
             If lstTemplates.SelectedItem Is Nothing Then
-                uiBtnTemplateInstall.Enabled = True
+                uiBtnTemplateInstall.Enabled = False
                 Exit Sub
             Else
                 uiBtnTemplateInstall.Enabled = False
