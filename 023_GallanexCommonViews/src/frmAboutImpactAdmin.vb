@@ -36,6 +36,7 @@ Public Class frmAboutImpactAdmin
     End Property
 
     Private Property UsersViewOptionsFile As String
+    Private AvailViewsFile As String
     Private Preferences As Classes.Preferences_Impact
     Private odsAvailUsers As DataTable = New DataTable("AvailUsers")
     Private AvailViewsDataTable As Classes.ModuleOptions.AvailViewsDataTable
@@ -68,10 +69,10 @@ Public Class frmAboutImpactAdmin
     Private Sub SavePreferences()
         Try
             odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
-            ' This stays Nothing until a user row has been selected once. Until then only the user
+            ' This stays Nothing until a user's modules have been loaded once. Until then only the user
             ' list is saved.
-            If (UsersViewOptionsFile IsNot Nothing) Then
-                AvailViewsDataTable.WriteXml(UsersViewOptionsFile, XmlWriteMode.WriteSchema)
+            If (AvailViewsFile IsNot Nothing) Then
+                AvailViewsDataTable.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
             End If
         Catch ex As Exception
             Utilities.LogError.Write(ex, "SavePreferences")
@@ -81,6 +82,7 @@ Public Class frmAboutImpactAdmin
     Private Sub LoadAvailViews()
         Try
             AvailViewsDataTable = Me.Preferences.LoadModulesDataSet(HostFramework, UsersViewOptionsFile)
+            AvailViewsFile = UsersViewOptionsFile
             GridEXModules.SetDataBinding(AvailViewsDataTable, "")
         Catch ex As Exception
             Utilities.LogError.Write(ex, "LoadViews")
@@ -171,10 +173,10 @@ Public Class frmAboutImpactAdmin
                 blnFound = False
 
                 For Each dr In odsAvailUsers.Rows
-                    ' A stored row matches when its UserID text equals the user's Key. UserID is
-                    ' then rewritten with ContactId, the value the per-user file name is built
-                    ' from.
-                    If dr("UserID").ToString = objAvailUser.Key.ToString Then
+                    ' A stored row matches when its UserID text equals the user's Key or its
+                    ' ContactId (which saved rows hold). UserID is then rewritten with ContactId,
+                    ' the value the per-user file name is built from.
+                    If dr("UserID").ToString = objAvailUser.Key.ToString OrElse dr("UserID").ToString = objAvailUser.ContactId.ToString Then
                         dr("UserID") = objAvailUser.ContactId
                         dr("UserName") = objAvailUser.Name
                         dr.AcceptChanges()

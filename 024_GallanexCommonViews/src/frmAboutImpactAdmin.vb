@@ -37,10 +37,12 @@ Public Class frmAboutImpactAdmin
         End Get
     End Property
     ''' <summary>
-    ''' Stays Nothing until a user row is first selected, so SavePreferences writes only the users
-    ''' file until then.
+    ''' Stays Nothing until a user row is first selected.
     ''' </summary>
     Private Property UsersViewOptionsFile As String
+    ' The file whose views table is loaded: SavePreferences writes the table back there only, and
+    ' skips it while this is Nothing (no user's views loaded yet).
+    Private AvailViewsFile As String
 
     Public Sub New(ByVal HostApplication As Act.UI.ActApplication, _
                    ByVal HostFramework As ActFramework, _
@@ -64,7 +66,7 @@ Public Class frmAboutImpactAdmin
 
         Try
             odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
-            If UsersViewOptionsFile IsNot Nothing Then odsAvailViews.WriteXml(UsersViewOptionsFile, XmlWriteMode.WriteSchema)
+            If AvailViewsFile IsNot Nothing Then odsAvailViews.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
             LogError.Write(ex, "SavePreferences")
         End Try
@@ -74,6 +76,7 @@ Public Class frmAboutImpactAdmin
         Try
             odsAvailViews = New DataTable("AvailViews")
             odsAvailViews = Preferences.GetSubEntitiesDataTableOptions(HostFramework, PluginMode, oDSSubEntities, UsersViewOptionsFile)
+            AvailViewsFile = UsersViewOptionsFile
 
             GridEXViews.SetDataBinding(odsAvailViews, "")
         Catch ex As Exception
@@ -155,7 +158,7 @@ Public Class frmAboutImpactAdmin
             For Each oAvailUser As ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
                 aParentFound = False
                 For Each ODR As DataRow In odsAvailUsers.Rows
-                    If ODR.Item("UserID") = oAvailUser.Key.ToString Then
+                    If ODR.Item("UserID") = oAvailUser.Key.ToString OrElse ODR.Item("UserID") = oAvailUser.ContactId.ToString Then
 
                         ODR.Item("UserID") = oAvailUser.ContactId
                         ODR.Item("UserName") = oAvailUser.Name

@@ -31,10 +31,12 @@ Public Class frmAboutImpactAdmin
         End Get
     End Property
     ''' <summary>
-    ''' This stays Nothing until a user row is selected. SavePreferences skips the per-user views
-    ''' file while it is Nothing.
+    ''' This stays Nothing until a user row is selected.
     ''' </summary>
     Private Property UsersViewOptionsFile() As String
+    ' The file whose modules table is loaded: SavePreferences writes the table back there only, and
+    ' skips it while this is Nothing (no user's modules loaded yet).
+    Private AvailViewsFile As String
     Public Sub New(ByVal HostApplication As Act.UI.ActApplication, _
                    ByVal HostFramework As Act.Framework.ActFramework, _
                    ByVal PluginMode As Gallanex.Common.Utilities.GallanexEnumorators.PluginMode, _
@@ -68,8 +70,8 @@ Public Class frmAboutImpactAdmin
         Try
             odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
 
-            If UsersViewOptionsFile IsNot Nothing Then
-                AvailViewsDataTable.WriteXml(UsersViewOptionsFile, XmlWriteMode.WriteSchema)
+            If AvailViewsFile IsNot Nothing Then
+                AvailViewsDataTable.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
             End If
 
         Catch ex As Exception
@@ -79,6 +81,7 @@ Public Class frmAboutImpactAdmin
     Private Sub LoadAvailViews()
         Try
             AvailViewsDataTable = Preferences.LoadModulesDataSet(HostFramework, UsersViewOptionsFile)
+            AvailViewsFile = UsersViewOptionsFile
 
             GridEXModules.SetDataBinding(AvailViewsDataTable, "")
 
@@ -163,7 +166,7 @@ Public Class frmAboutImpactAdmin
             For Each AvailUser In HostFramework.Activities.GetAvailUsers
                 NewUser = False
                 For Each Row In odsAvailUsers.Rows
-                    If Row.Item("UserID") = AvailUser.Key.ToString Then
+                    If Row.Item("UserID") = AvailUser.Key.ToString OrElse Row.Item("UserID") = AvailUser.ContactId.ToString Then
                         ' Grab the most recent user's name 
                         Row.Item("UserID") = AvailUser.ContactId
                         Row.Item("UserName") = AvailUser.Name

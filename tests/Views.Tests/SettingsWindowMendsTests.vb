@@ -25,6 +25,46 @@ Public Class SettingsWindowMendsTests
     End Function
 
     ''' <summary>
+    ''' The Administrator Panel: a Runtime user selected (their modules loaded), then a Designer user, then another user;
+    ''' each user's modules go to that user's own file, so the Designer user, whose modules were never loaded, gets none.
+    ''' </summary>
+    <Fact>
+    Public Sub AdministratorPanelWritesNoUsersModulesIntoAnotherUsersFile()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Users As String = App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\Impact\Users\"
+            Directory.CreateDirectory(Users)
+            ' The users file as the panel keeps it: Alex Reed in Runtime mode, the others in Designer mode.
+            Dim Modes As New DataTable("AvailUsers")
+            Modes.Columns.Add("UserID", GetType(String))
+            Modes.Columns.Add("UserName", GetType(String))
+            Modes.Columns.Add("AppMode", GetType(Integer))
+            Dim Ids As New Dictionary(Of String, String)
+            For Each User As Act.Framework.ActivityAvailUsers.AvailUser In App.ActFramework.Activities.GetAvailUsers().Cast(Of Act.Framework.ActivityAvailUsers.AvailUser)().OrderBy(Function(U) U.Name)
+                Ids(User.Name) = User.ContactId.ToString()
+                Modes.Rows.Add(User.ContactId.ToString(), User.Name, If(User.Name = "Alex Reed", GallanexEnumorators.ApplicationMode.Runtime, GallanexEnumorators.ApplicationMode.Designer))
+            Next
+            Modes.WriteXml(Users & "Users.Admin.XML", XmlWriteMode.WriteSchema)
+
+            Dim Preferences As New Preferences_Impact(Folder(), App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString())
+            Using Panel As New frmAboutImpactAdmin(App, App.ActFramework, GallanexEnumorators.PluginMode.Impact, New ModuleOptions.AvailViewsDataTable(), Preferences)
+                Panel.Show()
+                Dim Grid As Janus.Windows.GridEX.GridEX = DirectCast(Panel.Controls.Find("GridEXUsers", True)(0), Janus.Windows.GridEX.GridEX)
+                Assert.Equal({"Alex Reed", "Dana Moss", "Sam Ortiz"}, Enumerable.Range(0, Grid.RowCount).Select(Function(I) CStr(CType(Grid.GetRow(I).DataRow, DataRowView)("UserName"))).ToArray())
+                For I As Integer = 0 To 2
+                    Grid.Row = I
+                    Application.DoEvents()
+                Next
+            End Using
+
+            Assert.True(File.Exists(Users & Ids("Alex Reed") & ".xml"))
+            Assert.False(File.Exists(Users & Ids("Dana Moss") & ".xml"))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The settings window's "use enhanced" button on an activity type that doesn't use the enhanced edit form: the
     ''' type is ticked and noted as enabled in the rules the window saves (the tick set in code raises no cell event).
     ''' </summary>
