@@ -128,7 +128,7 @@ Public Class frmAboutImpactAdminModule
             For Each usr As Act.Framework.ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers()
                 bAdd = False
                 For Each odr In odsAvailUsers.Rows
-                    If odr.Item("UserID") = usr.Key.ToString Then
+                    If odr.Item("UserID") = usr.Key.ToString OrElse odr.Item("UserID") = usr.ContactId.ToString Then
                         odr.Item("UserID") = usr.ContactId
                         odr.Item("UserName") = usr.Name
                         odr.AcceptChanges()

@@ -155,9 +155,9 @@ Public Class frmAboutImpactAdminModule
       For Each AvailUser As Act.Framework.ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
         DataRowFound = False
         For Each dr As DataRow In odsAvailUsers.Rows
-          ' A stored row matches when its UserID equals the user's Key, and is then rewritten with
-          ' ContactId and the current name.
-          If dr("UserID") = AvailUser.Key.ToString Then
+          ' A stored row matches when its UserID equals the user's Key or its ContactId (which
+          ' saved rows hold), and is then rewritten with ContactId and the current name.
+          If dr("UserID") = AvailUser.Key.ToString OrElse dr("UserID") = AvailUser.ContactId.ToString Then
             dr("UserID") = AvailUser.ContactId
             dr("UserName") = AvailUser.Name
             dr.AcceptChanges()
