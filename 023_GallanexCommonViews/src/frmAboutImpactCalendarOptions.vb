@@ -29,7 +29,7 @@ Public Class frmAboutImpactCalendarOptions
     Private Function SavePreferences() As Boolean
         If cboStartDate.Text <> String.Empty And
             cboEndDate.Text <> String.Empty And
-            cboLabel1.Text <> String.Empty Then
+            cboLabel1.Text <> String.Empty And cboLabel1.Text <> "(none)" Then
             'Set custom view switch.
             drEntity("CalendarSwitch") = uichkCalendarSwitch.Checked.ToString.ToUpper
             ' Only the passed DataRow is changed; committing it is left to the caller.
@@ -100,9 +100,8 @@ Public Class frmAboutImpactCalendarOptions
                 End If
             Next
 
-            ' With no .dly files, index 0 is out of range and throws; the catch then skips every
-            ' selection below.
-            cboDataEntry.SelectedIndex = intCurrentForm
+            ' With no .dly files, no form is selected and the selections below still run.
+            If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intCurrentForm
 
             ' Sorting reorders the items after they are added, so the saved fields below are
             ' matched by DisplayName, not by index.

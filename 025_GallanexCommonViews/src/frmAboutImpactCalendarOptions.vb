@@ -34,7 +34,7 @@ Public Class frmAboutImpactCalendarOptions
     ''' </summary>
     Private Function SavePreferences() As Boolean
 
-        If cboStartDate.Text <> String.Empty And cboEndDate.Text <> String.Empty And cboLabel1.Text <> String.Empty Then
+        If cboStartDate.Text <> String.Empty And cboEndDate.Text <> String.Empty And cboLabel1.Text <> String.Empty And cboLabel1.Text <> "(none)" Then
             'calender switch
             drEntity.Item("CalendarSwitch") = uichkCalendarSwitch.Checked.ToString.ToUpper
             'data-entry form name
@@ -124,8 +124,8 @@ Public Class frmAboutImpactCalendarOptions
                 End If
 
             Next
-            'update the selected index
-            cboDataEntry.SelectedIndex = intSelection
+            'update the selected index (with no .dly files none is selected and the selections below still run)
+            If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intSelection
 
             'SORT Start and End
             cboStartDate.Sorted = True
