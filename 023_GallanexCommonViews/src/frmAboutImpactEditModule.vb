@@ -63,15 +63,17 @@ Public Class frmAboutImpactEditModule
                 Try
                     ' File.Copy does not overwrite, so an existing icon for this name is removed
                     ' first. The name is the one passed in, not the edited display name.
-                    If (File.Exists(Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")) Then
-                        File.Delete(Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")
+                    If Not String.Equals(Path.GetFullPath(dlg.FileName), Path.GetFullPath(Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg"), StringComparison.OrdinalIgnoreCase) Then
+                        If (File.Exists(Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")) Then
+                            File.Delete(Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")
+                        End If
+
+                        ' The bytes are copied unchanged, so the stored file keeps the source's format
+                        ' under a .jpg name.
+                        File.Copy(dlg.FileName, Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")
                     End If
 
-                    ' The bytes are copied unchanged, so the stored file keeps the source's format
-                    ' under a .jpg name.
-                    File.Copy(dlg.FileName, Preferences.PreferenceFolderShared & Me.EntitytName & ".jpg")
-
-                    Using fs = New FileStream(dlg.FileName, FileMode.Open)
+                    Using fs = New FileStream(dlg.FileName, FileMode.Open, FileAccess.Read)
                         ' Image.FromStream needs its stream for the image's lifetime; copying into
                         ' a new Bitmap lets the file close here.
                         Using loaded As Image = Image.FromStream(fs)

@@ -51,8 +51,11 @@ Public Class frmAboutImpactEditModule
 
                 Dim fullpath = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntitytName & ".jpg"
                 If File.Exists(fullpath) = True Then
-                    Using fstr As New FileStream(fullpath, FileMode.Open)
-                        btnImage.Image = Bitmap.FromStream(fstr)
+                    Using fstr As New FileStream(fullpath, FileMode.Open, FileAccess.Read)
+                        ' The image is copied, as one read from a stream needs it open for its whole life.
+                        Using loaded As Image = Image.FromStream(fstr)
+                            btnImage.Image = New Bitmap(loaded)
+                        End Using
                     End Using
                 End If
             Catch ex As Exception
@@ -72,10 +75,12 @@ Public Class frmAboutImpactEditModule
             If dlgFile.ShowDialog = DialogResult.OK Then
                 Try
                     ' File.Copy without overwrite throws if the target exists, so any earlier
-                    ' image is deleted first.
-                    If File.Exists(Preferences.PreferenceFolderShared & EntitytName & ".jpg") Then File.Delete(Preferences.PreferenceFolderShared & EntitytName & ".jpg")
-                    ' The file is copied unchanged under a .jpg name, whatever format was picked.
-                    File.Copy(dlgFile.FileName, Preferences.PreferenceFolderShared & EntitytName & ".jpg")
+                    ' image is deleted first, unless the stored image itself was picked.
+                    If Not String.Equals(Path.GetFullPath(dlgFile.FileName), Path.GetFullPath(Preferences.PreferenceFolderShared & EntitytName & ".jpg"), StringComparison.OrdinalIgnoreCase) Then
+                        If File.Exists(Preferences.PreferenceFolderShared & EntitytName & ".jpg") Then File.Delete(Preferences.PreferenceFolderShared & EntitytName & ".jpg")
+                        ' The file is copied unchanged under a .jpg name, whatever format was picked.
+                        File.Copy(dlgFile.FileName, Preferences.PreferenceFolderShared & EntitytName & ".jpg")
+                    End If
                     UpdateImage()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Gallanex.UI.Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
