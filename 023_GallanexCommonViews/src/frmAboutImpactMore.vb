@@ -187,15 +187,14 @@ Public Class frmAboutImpactMore
 
     Private Sub uiBtnWordAddon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnWordAddon.Click
         ' The direction comes from the stored flag, not from the actual registration state. The
-        ' flag is written before the register or unregister call runs.
+        ' flag is written only when the register or unregister call succeeds (both log their own
+        ' errors and return False).
         If Preferences.GetValue("IsRegisteredV12:adxloader64.dll") = "FALSE" Then
-            Preferences.SetValue("IsRegisteredV12:adxloader64.dll", "TRUE")
-            Gallanex.Common.Utilities.Computer.RegisterDLL(Application.StartupPath & "\Plugins\adxloader64.dll", False)
+            If Gallanex.Common.Utilities.Computer.RegisterDLL(Application.StartupPath & "\Plugins\adxloader64.dll", False) Then Preferences.SetValue("IsRegisteredV12:adxloader64.dll", "TRUE")
         Else
-            Preferences.SetValue("IsRegisteredV12:adxloader64.dll", "FALSE")
 
 
-            Gallanex.Common.Utilities.Computer.UnRegisterDLL(Application.StartupPath & "\Plugins\adxloader64.dll", False)
+            If Gallanex.Common.Utilities.Computer.UnRegisterDLL(Application.StartupPath & "\Plugins\adxloader64.dll", False) Then Preferences.SetValue("IsRegisteredV12:adxloader64.dll", "FALSE")
         End If
 
         If Preferences.GetValue("IsRegisteredV12:adxloader64.dll") = "FALSE" Then
@@ -223,8 +222,9 @@ Public Class frmAboutImpactMore
             ' Button2 makes No the default, so pressing Enter does not start the long run.
             Dim response As System.Windows.Forms.DialogResult = MessageBox.Show("Run ACT! OLEDB.2 diagnostics now? " & ControlChars.Cr & ControlChars.Cr & "This may take a minute or two to run.", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If response = System.Windows.Forms.DialogResult.Yes Then
-                Dim frm As New frmSQLOLEDBDiag(Me.HostFramework, Me.Preferences, String.Empty)
-                frm.ShowDialog(Me)
+                Using frm As New frmSQLOLEDBDiag(Me.HostFramework, Me.Preferences, String.Empty)
+                    frm.ShowDialog(Me)
+                End Using
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "uibtnDiagnosticsRun_Click")
@@ -236,7 +236,12 @@ Public Class frmAboutImpactMore
     End Sub
 
     Private Sub btnSupportFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSupportFiles.Click
-        Process.Start(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\")
+        Try
+            Process.Start(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\")
+        Catch ex As Exception
+            Gallanex.Common.Utilities.LogError.Write(ex, "btnSupportFiles_Click")
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub chkShowAllDlls_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkShowAllDlls.CheckedChanged
@@ -245,8 +250,9 @@ Public Class frmAboutImpactMore
 
 
     Private Sub btnSpeedTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSpeedTest.Click
-        Dim f As New Gallanex.Common.Views.frmAboutImpactMoreSpeed(Me.HostApplication, Me.HostFramework, Me.Preferences)
-        f.ShowDialog()
+        Using f As New Gallanex.Common.Views.frmAboutImpactMoreSpeed(Me.HostApplication, Me.HostFramework, Me.Preferences)
+            f.ShowDialog()
+        End Using
 
     End Sub
 

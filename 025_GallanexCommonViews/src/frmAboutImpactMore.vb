@@ -183,13 +183,12 @@ Partial Public Class frmAboutImpactMore
     End Sub
     Private Sub uiBtnWordAddon_Click(sender As System.Object, e As System.EventArgs) Handles uiBtnWordAddon.Click
         ' Same rule as the constructor: anything but "FALSE" means the add-in is currently
-        ' registered, so this click unregisters it.
+        ' registered, so this click unregisters it. The flag changes only when the call succeeds
+        ' (both log their own errors and return False).
         If Preferences.GetValue("IsRegistered:adxLoader.dll") = "FALSE" Then
-            Preferences.SetValue("IsRegistered:adxLoader.dll", "TRUE")
-            Utilities.Computer.RegisterDLL(Application.StartupPath & "\Plugins\adxLoader.dll", False)
+            If Utilities.Computer.RegisterDLL(Application.StartupPath & "\Plugins\adxLoader.dll", False) Then Preferences.SetValue("IsRegistered:adxLoader.dll", "TRUE")
         Else
-            Preferences.SetValue("IsRegistered:adxLoader.dll", "FALSE")
-            Utilities.Computer.UnRegisterDLL(Application.StartupPath & "\Plugins\adxLoader.dll", False)
+            If Utilities.Computer.UnRegisterDLL(Application.StartupPath & "\Plugins\adxLoader.dll", False) Then Preferences.SetValue("IsRegistered:adxLoader.dll", "FALSE")
         End If
         ' Re-reads the stored flag so the caption follows the new state.
         If Preferences.GetValue("IsRegistered:adxLoader.dll") = "FALSE" Then

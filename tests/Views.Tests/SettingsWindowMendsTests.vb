@@ -65,6 +65,30 @@ Public Class SettingsWindowMendsTests
     End Sub
 
     ''' <summary>
+    ''' The More dialog's Word add-on button, clicked to register an add-on that isn't installed (no adxLoader.dll in
+    ''' the Plugins folder): nothing is registered, so the add-on stays noted as unregistered and the button still
+    ''' offers to register it.
+    ''' </summary>
+    <Fact>
+    Public Sub WordAddOnStaysUnregisteredWhenItsRegistrationFails()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Preferences As New Preferences_Impact(Folder(), App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString())
+            Preferences.SetValue("IsRegistered:adxLoader.dll", "FALSE")
+            Using More As New frmAboutImpactMore(App, App.ActFramework, Nothing, Preferences)
+                More.Show()
+                Dim Button As Button = DirectCast(More.Controls.Find("uiBtnWordAddon", True)(0), Button)
+                Button.PerformClick()
+
+                Assert.Equal("FALSE", Preferences.GetValue("IsRegistered:adxLoader.dll"))
+                Assert.DoesNotContain("UNRegister", Button.Text)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The settings window's "use enhanced" button on an activity type that doesn't use the enhanced edit form: the
     ''' type is ticked and noted as enabled in the rules the window saves (the tick set in code raises no cell event).
     ''' </summary>
