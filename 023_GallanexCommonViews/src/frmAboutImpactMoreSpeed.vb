@@ -41,6 +41,7 @@ Public Class frmAboutImpactMoreSpeed
             Next
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Impact")
         End Try
 
     End Sub
@@ -59,31 +60,34 @@ Public Class frmAboutImpactMoreSpeed
                     DescriptorBaseManager.SuspendNotification()
                     HostFramework.Database.LockDatabase(DatabaseLockReason.UserLocked)
                 Catch ex As Exception
+                    DescriptorBaseManager.ResumeNotification()
                     MessageBox.Show(ex.Message, "Impact")
                     Return
                 End Try
-                Dim idx As Integer = 0
-                For Each fd As FieldDescriptor In chklstFields.Items
-                    ' The CheckState is read as a Boolean: Unchecked is false, while Checked or
-                    ' Indeterminate is true. idx counts in Items order, which is the same index
-                    ' GetItemCheckState uses.
-                    If chklstFields.GetItemCheckState(idx) Then
-                        ' A field is saved only when its tracking differs from its tick.
-                        If Not fd.IsTracked Then
-                            fd.IsTracked = True
-                            HostFramework.Fields.Save(fd)
+                Try
+                    Dim idx As Integer = 0
+                    For Each fd As FieldDescriptor In chklstFields.Items
+                        ' The CheckState is read as a Boolean: Unchecked is false, while Checked or
+                        ' Indeterminate is true. idx counts in Items order, which is the same index
+                        ' GetItemCheckState uses.
+                        If chklstFields.GetItemCheckState(idx) Then
+                            ' A field is saved only when its tracking differs from its tick.
+                            If Not fd.IsTracked Then
+                                fd.IsTracked = True
+                                HostFramework.Fields.Save(fd)
+                            End If
+                        Else
+                            If fd.IsTracked Then
+                                fd.IsTracked = False
+                                HostFramework.Fields.Save(fd)
+                            End If
                         End If
-                    Else
-                        If fd.IsTracked Then
-                            fd.IsTracked = False
-                            HostFramework.Fields.Save(fd)
-                        End If
-                    End If
-                    idx += 1
-                Next
-
-                HostFramework.Database.UnlockDatabase()
-                DescriptorBaseManager.ResumeNotification()
+                        idx += 1
+                    Next
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                    DescriptorBaseManager.ResumeNotification()
+                End Try
                 HostFramework.Fields.RefreshSchema()
                 MessageBox.Show("Changes completed.", "Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()
