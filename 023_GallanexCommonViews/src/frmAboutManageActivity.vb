@@ -111,6 +111,7 @@ Public Class frmAboutManageActivity
             End If
         Catch ex As Exception
             LogError.Write(ex, "uibtnSave_Click")
+            Me.DialogResult = System.Windows.Forms.DialogResult.None
         End Try
     End Sub
 End Class
