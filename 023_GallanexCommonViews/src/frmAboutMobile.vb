@@ -85,6 +85,7 @@ Public Class frmAboutMobile
         Dim frmDiag As New frmDiagLevel
         ' Modal, so this form waits until the diagnostics dialog closes.
         frmDiag.ShowDialog()
+        frmDiag.Dispose()
     End Sub
 
 End Class
