@@ -128,7 +128,7 @@ Public NotInheritable Class frmActivitesMultiple
             If Me.HostApplication.ApplicationState.CurrentContact.FullName <> Nothing Then contactname = Me.HostApplication.ApplicationState.CurrentContact.FullName
             If Me.HostApplication.ApplicationState.CurrentContact.Company <> Nothing Then contactname = contactname & " [ " & Me.HostApplication.ApplicationState.CurrentContact.Company & " ] "
 
-            Me.lblCurrentContact.Text = Me.HostApplication.ApplicationState.CurrentContact.FullName
+            Me.lblCurrentContact.Text = contactname
 
 
         Catch ex As Exception
@@ -249,7 +249,7 @@ Public NotInheritable Class frmActivitesMultiple
                 If Me.RadContactRecordManager.Checked Then
                     message = "Create " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities series for " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString & " selected contacts?"
                 Else
-                    message = "Create " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities series for " & lstUsers.SelectedItems.Count.ToString & " selected users?"
+                    message = "Create " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities series for " & lstUsersSeries.SelectedItems.Count.ToString & " selected users?"
                 End If
             End If
 
@@ -286,7 +286,9 @@ Public NotInheritable Class frmActivitesMultiple
                     ' Assigns users round-robin across the contacts. With 3 selected users,
                     ' contacts 1 to 5 get users 0,1,2,0,1. If no user is selected, the count minus
                     ' 1 is -1, so the index is reset to 0 for every contact.
-                    If userCount > lstUsers.SelectedItems.Count - 1 Then
+                    Dim selectedUserCount As Integer = lstUsers.SelectedItems.Count
+                    If Me.radSelectedUsersSeries.SelectedTab Is Me.tbActivitySeries Then selectedUserCount = lstUsersSeries.SelectedItems.Count
+                    If userCount > selectedUserCount - 1 Then
                         userCount = 0
                     End If
 
@@ -359,9 +361,12 @@ Public NotInheritable Class frmActivitesMultiple
 
                     Else
 
-                        ' Here AnchorOffset is added as plain days whatever AnchorOffsetPeriod is.
-                        AN.StartTime = Anchor.AddDays(ASI.AnchorOffset)
-                        AN.EndTime = Anchor.AddDays(ASI.AnchorOffset).AddMinutes(ASI.Duration)
+                        ' Here weekends are allowed, and the period converts the offset to days.
+                        Dim offsetDays As Double = ASI.AnchorOffset
+                        If ASI.AnchorOffsetPeriod = AnchorOffsetPeriod.Weeks Then offsetDays = ASI.AnchorOffset * 7
+                        If ASI.AnchorOffsetPeriod = AnchorOffsetPeriod.Months Then offsetDays = ASI.AnchorOffset * 30
+                        AN.StartTime = Anchor.AddDays(offsetDays)
+                        AN.EndTime = Anchor.AddDays(offsetDays).AddMinutes(ASI.Duration)
 
                     End If
 

@@ -80,7 +80,7 @@ Public Class frmActivitesMultiple
             If HostApplication.ApplicationState.CurrentContact.FullName <> Nothing Then ContactDisplayHelp = HostApplication.ApplicationState.CurrentContact.FullName
             If HostApplication.ApplicationState.CurrentContact.Company <> Nothing Then ContactDisplayHelp = ContactDisplayHelp + " [ " + HostApplication.ApplicationState.CurrentContact.Company + " ] "
 
-            lblCurrentContact.Text = HostApplication.ApplicationState.CurrentContact.FullName
+            lblCurrentContact.Text = ContactDisplayHelp
 
 
         Catch ex As Exception
@@ -207,7 +207,7 @@ Public Class frmActivitesMultiple
                 If RadContactRecordManager.Checked = True Then
                     ConfirmMessage = "Create " & HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") + " activities series for " + HostApplication.ApplicationState.CurrentContactList.Count.ToString + " selected contacts?"
                 Else
-                    ConfirmMessage = "Create " & HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") + " activities series for " + lstUsers.SelectedItems.Count.ToString + " selected users?"
+                    ConfirmMessage = "Create " & HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") + " activities series for " + lstUsersSeries.SelectedItems.Count.ToString + " selected users?"
                 End If
 
             End If
@@ -242,7 +242,9 @@ Public Class frmActivitesMultiple
                     UserNumber = UserNumber + 1
                     ' Hands contacts to the selected users in turn. With 3 users, contacts get
                     ' users 0, 1, 2, 0, 1 and so on. With one user, every contact gets user 0.
-                    If UserNumber > lstUsers.SelectedItems.Count - 1 Then UserNumber = 0
+                    Dim SelectedUserCount As Integer = lstUsers.SelectedItems.Count
+                    If radSelectedUsersSeries.SelectedTab Is tbActivitySeries Then SelectedUserCount = lstUsersSeries.SelectedItems.Count
+                    If UserNumber > SelectedUserCount - 1 Then UserNumber = 0
                 Next
                 frm.Close()
                 MessageBox.Show(ActivityCreatedCount.ToString("n0") & " activities created.", "Activities", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -281,8 +283,8 @@ Public Class frmActivitesMultiple
                 For Each thisSeriesTemplate As Act.Framework.ActivitySeries.ActivitySeriesItem In thisSeries.Items
                     thisActivity = Me.HostFramework.Activities.CreateActivity(thisSeriesTemplate.Type)
                     thisActivity.IsTimeless = thisSeriesTemplate.IsTimeless
-                    ' Only the no-weekends branch reads AnchorOffsetPeriod. Otherwise the offset
-                    ' is always counted in plain days.
+                    ' Only the no-weekends branch moves a day offset off weekends. Otherwise the
+                    ' period converts the offset to days.
                     If thisSeriesTemplate.IsNoWeekends Then
                         Select Case thisSeriesTemplate.AnchorOffsetPeriod
                             Case Act.Framework.ActivitySeries.AnchorOffsetPeriod.Day
@@ -302,8 +304,11 @@ Public Class frmActivitesMultiple
                                 thisActivity.EndTime = myAnchor.AddDays(thisSeriesTemplate.AnchorOffset * 30).AddMinutes(thisSeriesTemplate.Duration)
                         End Select
                     Else
-                        thisActivity.StartTime = myAnchor.AddDays(thisSeriesTemplate.AnchorOffset)
-                        thisActivity.EndTime = myAnchor.AddDays(thisSeriesTemplate.AnchorOffset).AddMinutes(thisSeriesTemplate.Duration)
+                        Dim OffsetDays As Double = thisSeriesTemplate.AnchorOffset
+                        If thisSeriesTemplate.AnchorOffsetPeriod = Act.Framework.ActivitySeries.AnchorOffsetPeriod.Week Then OffsetDays = thisSeriesTemplate.AnchorOffset * 7
+                        If thisSeriesTemplate.AnchorOffsetPeriod = Act.Framework.ActivitySeries.AnchorOffsetPeriod.Month Then OffsetDays = thisSeriesTemplate.AnchorOffset * 30
+                        thisActivity.StartTime = myAnchor.AddDays(OffsetDays)
+                        thisActivity.EndTime = myAnchor.AddDays(OffsetDays).AddMinutes(thisSeriesTemplate.Duration)
                     End If
                     thisActivity.Details = txtDetails.Text
                     thisActivity.Location = txtLocation.Text

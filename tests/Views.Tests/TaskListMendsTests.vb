@@ -1,0 +1,57 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Gallanex.Common.Views
+Imports Gallanex.Common.Utilities
+Imports Xunit
+
+''' <summary>
+''' The mended small Views forms and the task list (issue 69).
+''' </summary>
+Public Class TaskListMendsTests
+
+    ''' <summary>
+    ''' The schedule-multiple window (frmActivitesMultiple, as the task list's and the lists' Schedule Multiple open it)
+    ''' schedules a series on the current contact: an item set two weeks after the anchor date (weekends allowed) starts
+    ''' fourteen days after it.
+    ''' </summary>
+    <Fact>
+    Public Sub ASeriesItemTwoWeeksAfterTheAnchorStartsFourteenDaysAfterIt()
+        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TaskListMendsTests).Assembly.Location), "sample.xml"), Data)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(Data, "Alex Reed", "")
+        ' The user answers OK to the count of activities created.
+        Dim Answers As New Timer With {.Interval = 150}
+        AddHandler Answers.Tick, Sub()
+                                     For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If F.Visible AndAlso F.GetType().FullName.Contains("MessageBox") Then F.DialogResult = DialogResult.OK
+                                     Next
+                                 End Sub
+        Answers.Start()
+        Try
+            Dim Series As New Act.Framework.ActivitySeries.ActivitySeries With {.Name = "Follow-up"}
+            Series.Items.Add(New Act.Framework.ActivitySeries.ActivitySeriesItem With {
+                .Type = App.ActFramework.Activities.GetActivityTypes(False)(0), .Regarding = "Two weeks on",
+                .AnchorOffset = 2, .AnchorOffsetPeriod = Act.Framework.ActivitySeries.AnchorOffsetPeriod.Week, .Duration = 30})
+            Dim Anchor As Date
+            Using Multiple As New frmActivitesMultiple(App, App.ActFramework)
+                Multiple.Show()
+                Dim Tabs As TabControl = CType(Multiple.Controls.Find("radSelectedUsersSeries", True)(0), TabControl)
+                Tabs.SelectedTab = CType(Multiple.Controls.Find("tbActivitySeries", True)(0), TabPage)
+                Multiple.lstActivitySeries.DataSource = New Act.Framework.ActivitySeries.ActivitySeries() {Series}
+                Multiple.lstActivitySeries.SelectedIndex = 0
+                Multiple.lstUsersSeries.SelectedIndex = 0
+                CType(Multiple.Controls.Find("chkSelecteduserisOrganizer", True)(0), CheckBox).Checked = True
+                Anchor = CType(Multiple.Controls.Find("dtStartDateAnchor", True)(0), DateTimePicker).Value.Date
+                CType(Multiple.Controls.Find("uiBtnCreateCurrent", True)(0), Button).PerformClick()
+            End Using
+            Dim Scheduled = App.ActFramework.Activities.GetActivitiesForContact(App.ApplicationState.CurrentContact).Cast(Of Act.Framework.Activities.Activity)().Where(Function(A) A.Regarding = "Two weeks on").ToList()
+            Assert.Equal(New Date() {Anchor.AddDays(14)}, Scheduled.Select(Function(A) A.StartTime.Date).ToArray())
+        Finally
+            Answers.Stop()
+            App.Close()
+        End Try
+    End Sub
+
+End Class
