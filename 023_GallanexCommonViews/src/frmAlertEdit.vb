@@ -204,8 +204,17 @@ Public Class frmAlertEdit
                     End If
                 Catch ex As Exception
                 End Try
+                ts.Dispose()
                 ' The list is saved before reloading, because LoadReportGrid rereads the XML file.
-                Me.dtReports.WriteXml(Me.ReportPath & "\Extended Reports Properties.xml")
+                Dim dtAll As DataTable = Me.dtReports.Clone()
+                dtAll.ReadXml(Me.ReportPath & "\Extended Reports Properties.xml")
+                For Each allRow As System.Data.DataRow In dtAll.Rows
+                    If allRow("Category").ToString = Me.AutomationName AndAlso allRow("Location").ToString.ToUpper = reminderToE.ToUpper Then
+                        allRow.Delete()
+                        Exit For
+                    End If
+                Next
+                dtAll.WriteXml(Me.ReportPath & "\Extended Reports Properties.xml")
                 Me.LoadReportGrid()
             End If
         Catch pEx As Exception
@@ -243,6 +252,7 @@ Public Class frmAlertEdit
                     End If
                 Catch ex As Exception
                 End Try
+                ts.Dispose()
             End If
         Catch pEx As Exception
             Gallanex.Common.Utilities.LogError.Write(pEx, "UiBtnAutoRunNow_Click")
@@ -279,10 +289,14 @@ Public Class frmAlertEdit
     End Sub
 
     Private Sub UiBtnViewCondition_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UiBtnViewCondition.Click
-        Dim TaskName As String = Me.AutomationName & Me.CurrentDatabase & " " & Gallanex.Common.Utilities.Computer.JustFileNameNoExt(Me.GridEx_Alerts.GetRow.DataRow.row("Location"))
-        ' The Description column is shown under the FILTER label.
-        Dim message As String = "TASKNAME:" & vbCr & TaskName & vbCr & vbCr & "FILTER:" & vbCr + Me.GridEx_Alerts.GetRow.DataRow.row("Description")
-        MessageBox.Show(message, "Impact", MessageBoxButtons.OK)
+        Try
+            Dim TaskName As String = Me.AutomationName & Me.CurrentDatabase & " " & Gallanex.Common.Utilities.Computer.JustFileNameNoExt(Me.GridEx_Alerts.GetRow.DataRow.row("Location"))
+            ' The Description column is shown under the FILTER label.
+            Dim message As String = "TASKNAME:" & vbCr & TaskName & vbCr & vbCr & "FILTER:" & vbCr & Me.GridEx_Alerts.GetRow.DataRow.row("Description")
+            MessageBox.Show(message, "Impact", MessageBoxButtons.OK)
+        Catch pEx As Exception
+            Gallanex.Common.Utilities.LogError.Write(pEx, "UiBtnViewCondition_Click")
+        End Try
     End Sub
 #End Region
 

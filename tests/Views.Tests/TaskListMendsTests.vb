@@ -10,7 +10,51 @@ Imports Xunit
 Public Class TaskListMendsTests
 
     ''' <summary>
-    ''' The schedule-multiple window (frmActivitesMultiple, as the task list's and the lists' Schedule Multiple open it)
+    ''' The alerts window (frmAlertEdit) lists the alerts of the reports' properties file, which also holds the reports;
+    ''' deleting an alert (answered Yes) removes that alert's entry and keeps the report's.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletingAnAlertKeepsTheReportsOfThePropertiesFile()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "alerts-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Dim Entries As New DataTable("CustomReports")
+        For Each Name As String In {"Category", "ReportName", "Description", "Location"}
+            Entries.Columns.Add(Name, GetType(String))
+        Next
+        For Each Entry As String() In {New String() {"ACT Alert ", "Overdue calls"}, New String() {"Run Report ", "Sales by region"}}
+            Dim Location As String = Path.Combine(Folder, Entry(1) & ".repx")
+            File.WriteAllText(Location, "")
+            Entries.Rows.Add(Entry(0), Entry(1), "", Location)
+        Next
+        Dim Properties As String = Path.Combine(Folder, "Extended Reports Properties.xml")
+        Entries.WriteXml(Properties)
+
+        ' The user answers Yes to the delete question.
+        Dim Answers As New Timer With {.Interval = 150}
+        AddHandler Answers.Tick, Sub()
+                                     For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If F.Visible AndAlso F.GetType().FullName.Contains("MessageBox") Then F.DialogResult = DialogResult.Yes
+                                     Next
+                                 End Sub
+        Answers.Start()
+        Try
+            Using Alerts As New frmAlertEdit(Nothing, Folder, "sample", GallanexEnumorators.AutomationType.Alert)
+                Alerts.Show()
+                Application.DoEvents()
+                CType(Alerts.Controls.Find("bntDelete", True)(0), Button).PerformClick()
+            End Using
+        Finally
+            Answers.Stop()
+        End Try
+
+        Dim Saved As DataTable = Entries.Clone()
+        Saved.ReadXml(Properties)
+        Assert.Equal(New String() {"Sales by region"}, Saved.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("ReportName"))).ToArray())
+        Assert.False(File.Exists(Path.Combine(Folder, "Overdue calls.repx")))
+    End Sub
+
+    ''' <summary>
+    ''' The schedule-multiple window (frmActivitesMultiple, as the lists' Schedule Multiple opens it)
     ''' schedules a series on the current contact: an item set two weeks after the anchor date (weekends allowed) starts
     ''' fourteen days after it.
     ''' </summary>
