@@ -43,13 +43,13 @@ Public Class frmAlertName
 
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
 
-        Dim currFolder As String = Utilities.Computer.JustPath(Me.alertToDuplicate)
+        Dim currFolder As String = If(String.IsNullOrEmpty(Me.alertToDuplicate), "", Utilities.Computer.JustPath(Me.alertToDuplicate))
 
         ' Report files are named after the typed text, so "Weekly" is checked as "Weekly.repx" in
         ' the folder of alertToDuplicate.
         Dim currNewAlertName As String = Me.txtAlertName.Text & ".repx"
 
-        If IO.File.Exists(currFolder & "\" & currNewAlertName) Then
+        If Not String.IsNullOrEmpty(Me.alertToDuplicate) AndAlso IO.File.Exists(currFolder & "\" & currNewAlertName) Then
             MessageBox.Show("This Alert already exists.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             ' The OK button's own DialogResult would close the form after this handler runs;
             ' setting None keeps the dialog open so another name can be typed.
