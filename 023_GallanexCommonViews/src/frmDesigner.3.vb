@@ -113,11 +113,13 @@ Partial Public Class frmDesigner
                 Else
                     cboVirtualMode.Items.AddRange(New Object() {"Automatic ( default )", "Always ON", "Always OFF"})
                 End If
-                ' The stored string is converted to an index on assignment. An empty or
-                ' non-numeric value throws InvalidCastException, and a number outside 0 to 2
-                ' throws ArgumentOutOfRangeException. Both are only logged; this is the last step,
-                ' so nothing else is skipped.
-                cboVirtualMode.SelectedIndex = PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode" & "." & "Preference")
+                ' The stored string is converted to an index on assignment. An empty value selects
+                ' 0, the view's default. A non-numeric value throws InvalidCastException, and a number
+                ' outside 0 to 2 throws ArgumentOutOfRangeException. Both are only logged; this is
+                ' the last step, so nothing else is skipped.
+                Dim virtualModeValue As String = PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode" & "." & "Preference")
+                If String.IsNullOrEmpty(virtualModeValue) Then virtualModeValue = "0"
+                cboVirtualMode.SelectedIndex = virtualModeValue
 
             End If
 
@@ -428,11 +430,12 @@ Partial Public Class frmDesigner
 
     Private Sub uiBtnAdvanced_Click(sender As System.Object, e As System.EventArgs) Handles uiBtnAdvanced.Click
         Try
-            Dim FormatStylesAdvanced As New Gallanex.Common.Classes.frmFormatStylesAdvanced
-            ' The advanced dialog edits this same grid instance. Its changes are not read back
-            ' into this form's controls afterwards.
-            FormatStylesAdvanced.Grid = Me.GridEx
-            FormatStylesAdvanced.ShowDialog()
+            Using FormatStylesAdvanced As New Gallanex.Common.Classes.frmFormatStylesAdvanced
+                ' The advanced dialog edits this same grid instance. Its changes are not read back
+                ' into this form's controls afterwards.
+                FormatStylesAdvanced.Grid = Me.GridEx
+                FormatStylesAdvanced.ShowDialog()
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
         End Try

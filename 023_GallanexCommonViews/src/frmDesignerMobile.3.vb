@@ -185,8 +185,8 @@ Partial Public Class frmDesignerMobile
                 ' Inside this Else the view mode is never ReportDesigner, so only Taskbar gets the
                 ' second set of labels. Both sets keep the same order, so a stored index means the
                 ' same choice in either: 0 Automatic, 1 Always ON, 2 Always OFF. The saved value
-                ' is used directly as SelectedIndex. A value that cannot serve as an index from 0
-                ' to 2 raises an error, which the Catch logs.
+                ' is used directly as SelectedIndex, an empty one as 0. A value that cannot serve as
+                ' an index from 0 to 2 raises an error, which the Catch logs.
                 If EntityViewMode <> GallanexEnumorators.EntityViewMode.ReportDesigner And EntityViewMode <> GallanexEnumorators.EntityViewMode.Taskbar Then
                     cboVirtualMode.Items.AddRange(New Object() {"Automatic ( ON )", _
                                                                 "Always ON ( default )", _
@@ -200,7 +200,9 @@ Partial Public Class frmDesignerMobile
 
                 End If
                 'em-4896 - Load virtual mode setting (default 0)
-                cboVirtualMode.SelectedIndex = PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode.Preference")
+                Dim virtualModeValue As String = PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode.Preference")
+                If String.IsNullOrEmpty(virtualModeValue) Then virtualModeValue = "0"
+                cboVirtualMode.SelectedIndex = virtualModeValue
             End If
 
         Catch ex As Exception

@@ -127,10 +127,12 @@ Partial Public Class frmDesigner
                 cboVirtualMode.Items.AddRange(New Object() {"Automatic ( default )", "Always ON", "Always OFF"})
             End If
 
-            ' The preference must convert to 0, 1 or 2. Any other value raises an error, which the
-            ' catch below logs. Because this step runs last, everything above is already applied
-            ' when that happens.
-            cboVirtualMode.SelectedIndex = CInt(PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".VirtualMode.Preference"))
+            ' The preference must convert to 0, 1 or 2; an empty one selects 0, the view's default.
+            ' Any other value raises an error, which the catch below logs. Because this step runs
+            ' last, everything above is already applied when that happens.
+            Dim VirtualModeValue As String = PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".VirtualMode.Preference")
+            If String.IsNullOrEmpty(VirtualModeValue) Then VirtualModeValue = "0"
+            cboVirtualMode.SelectedIndex = CInt(VirtualModeValue)
 
 
         Catch ex As Exception
@@ -365,9 +367,10 @@ Partial Public Class frmDesigner
 
     Private Sub uiBtnAdvanced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdvanced.Click
         Try
-            Dim f As New Gallanex.Common.Classes.frmFormatStylesAdvanced
-            f.Grid = Me.GridEx
-            f.ShowDialog()
+            Using f As New Gallanex.Common.Classes.frmFormatStylesAdvanced
+                f.Grid = Me.GridEx
+                f.ShowDialog()
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
         End Try

@@ -13,11 +13,11 @@ Imports Xunit
 ''' </summary>
 Public Class DesignerTests
 
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
+    Friend Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
         Return DirectCast(Parent.Controls.Find(Name, True)(0), T)
     End Function
 
-    Private Shared Function Designer(ByVal App As Act.UI.ActApplication, ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Prefs As Preferences_Impact, ByVal PrefsView As Preferences_View) As frmDesigner
+    Friend Shared Function Designer(ByVal App As Act.UI.ActApplication, ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Prefs As Preferences_Impact, ByVal PrefsView As Preferences_View) As frmDesigner
         Return New frmDesigner(App, App.ActFramework, Grid, New DevExpress.XtraCharts.ChartControl, New DevExpress.XtraPivotGrid.PivotGridControl, ACTData.ACTTableName.Contacts, "CONTACT", Nothing, Nothing, Nothing, New ArrayList, Prefs, PrefsView, GallanexEnumorators.EntityViewMode.List, GallanexEnumorators.EntityTabMode.None, Nothing, False, Nothing)
     End Function
 
