@@ -191,7 +191,7 @@ Partial Public Class frmDesigner
                     Else
                         mColumn.ShowInFieldChooser = mColumn.Visible
                     End If
-                ElseIf mColumn.DataMember.ToString.ToUpper.StartsWith(mParentTable + " ") Then
+                ElseIf mColumn.DataMember.ToString.ToUpper.StartsWith(mParentTable.ToUpper + " ") Then
                     If chkShowParentTableColumns.Checked Then
                         mColumn.ShowInFieldChooser = True
                     Else
