@@ -399,8 +399,18 @@ Partial Public Class frmDesigner
                                 ' Int32 column becomes 12, while "abc" throws and the method
                                 ' returns False. Key and Column have already been written to the
                                 ' rule by then.
-                                Dim tmpObj As Object = Convert.ChangeType(txtValue1Color.Text.Trim, cColor.Column.Type)
-                                cColor.Value1 = tmpObj
+                                Dim selOperator As Janus.Windows.GridEX.ConditionOperator =
+                                    CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator)
+                                If txtValue1Color.Text.Trim = String.Empty AndAlso
+                                   (selOperator = Janus.Windows.GridEX.ConditionOperator.IsNull OrElse
+                                    selOperator = Janus.Windows.GridEX.ConditionOperator.IsEmpty) Then
+                                    ' IsNull and IsEmpty take no value, so an empty box is kept as
+                                    ' an empty string.
+                                    cColor.Value1 = String.Empty
+                                Else
+                                    Dim tmpObj As Object = Convert.ChangeType(txtValue1Color.Text.Trim, cColor.Column.Type)
+                                    cColor.Value1 = tmpObj
+                                End If
                             Catch
                                 MessageBox.Show("Value 1 is not valid.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK,
                                                 MessageBoxIcon.Information)

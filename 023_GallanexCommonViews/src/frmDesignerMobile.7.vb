@@ -366,8 +366,14 @@ Partial Public Class frmDesignerMobile
                                 ' Converts the trimmed text to the column's own type. For example,
                                 ' "42" on an Int32 column becomes 42, while "abc" throws and the
                                 ' save stops here.
-                                Dim val1 As Object = Convert.ChangeType(Me.txtValue1Color.Text.Trim, cColor.Column.Type)
-                                cColor.Value1 = val1
+                                ' IsNull and IsEmpty take no value, so an empty box is kept as an
+                                ' empty string.
+                                If Me.txtValue1Color.Text.Trim = String.Empty AndAlso (CType(Me.cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator) = Janus.Windows.GridEX.ConditionOperator.IsNull OrElse CType(Me.cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator) = Janus.Windows.GridEX.ConditionOperator.IsEmpty) Then
+                                    cColor.Value1 = String.Empty
+                                Else
+                                    Dim val1 As Object = Convert.ChangeType(Me.txtValue1Color.Text.Trim, cColor.Column.Type)
+                                    cColor.Value1 = val1
+                                End If
                             Catch
                                 MessageBox.Show("Value 1 is not valid.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Me.txtValue1Color.Focus()

@@ -63,8 +63,14 @@ Partial Public Class frmDesigner
                             ' Conversion uses the column's own type and the current culture, so
                             ' "1.5" or "1,5" may be rejected depending on locale. Key and Column
                             ' are already assigned when this fails and returns False.
-                            Dim obj1 As Object = Convert.ChangeType(txtValue1Color.Text.Trim, .Column.Type)
-                            .Value1 = obj1
+                            ' IsNull and IsEmpty take no value, so an empty box is kept as an empty
+                            ' string.
+                            If txtValue1Color.Text.Trim = String.Empty AndAlso (CType(cmbCondition.SelectedItem, ConditionOperator) = ConditionOperator.IsNull OrElse CType(cmbCondition.SelectedItem, ConditionOperator) = ConditionOperator.IsEmpty) Then
+                                .Value1 = String.Empty
+                            Else
+                                Dim obj1 As Object = Convert.ChangeType(txtValue1Color.Text.Trim, .Column.Type)
+                                .Value1 = obj1
+                            End If
                         Catch
                             MessageBox.Show("Value 1 is not valid.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             txtValue1Color.Focus()
