@@ -31,8 +31,8 @@ Partial Public Class frmDesigner
     ''' <summary>
     ''' Rebuilds the whole rule table from aryColorRules and writes it to the colour rules file. The
     ''' table is cleared first, so the file always holds exactly the rules now in the list. When the
-    ''' list is Nothing or empty, a file with no rows is written. Errors are logged and not raised,
-    ''' so callers cannot tell that a save failed.
+    ''' list is Nothing or empty, a file with no rows is written. Errors are logged and not raised;
+    ''' a failed save marks the form dirty again so the changes are not lost.
     ''' </summary>
     Private Sub ColorSaveColorRuleTable()
         'This save the colorrule into a dataset table
@@ -203,6 +203,7 @@ Partial Public Class frmDesigner
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColrRuleTable")
+            Me.IsDirty = True
         End Try
 
     End Sub
@@ -623,7 +624,6 @@ Partial Public Class frmDesigner
         Try
 
             If SaveColorRule(_CurrentColorRule) Then
-                GridEX_Conditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.True
 
                 If Not GridEX_Conditions.GetRow Is Nothing Then
 
@@ -636,6 +636,7 @@ Partial Public Class frmDesigner
 
                         ' Delete is allowed on the grid only for this call, and the change goes
                         ' straight to the file instead of waiting for a separate save.
+                        GridEX_Conditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.True
                         GridEX_Conditions.Delete()
                         GridEX_Conditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                         ' The dirty flag is cleared before the table is saved, because the removal

@@ -289,6 +289,7 @@ Partial Public Class frmDesigner
 
         Catch Ex As Exception
             LogError.Write(Ex, "SaveColrRuleTable")
+            IsDirty = True
         End Try
     End Sub
 
