@@ -23,7 +23,7 @@ Partial Public Class frmDesignerCal
     ''' </summary>
     Public Sub SavePreferences()
         Try
-            ' Errors in this inner block are caught and not logged; the preference writes
+            ' Errors in this inner block are caught and logged; the preference writes
             ' below still run.
             Try
                 ' Boolean.ToString.ToUpper gives "TRUE" or "FALSE", the same text the IIf
@@ -47,6 +47,7 @@ Partial Public Class frmDesignerCal
 
             Catch ex As Exception
                 Dim Description As String = ""
+                Gallanex.Common.Utilities.LogError.Write(ex, "SavePreferences: EntityProject")
             End Try
             ' On/off options are stored as the strings "TRUE" and "FALSE", not as Booleans,
             ' and readers compare against that text.

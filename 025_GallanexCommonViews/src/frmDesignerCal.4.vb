@@ -32,8 +32,8 @@ Partial Public Class frmDesignerCal
 
         Try
 
-            ' Any failure while writing the project row is caught here so the rest of the
-            ' preferences still save.
+            ' Any failure while writing the project row is caught and logged here so the rest of
+            ' the preferences still save.
             Try
                 ' Boolean.ToString gives "True"/"False", and ToUpper turns that into
                 ' "TRUE"/"FALSE", the same strings the IIf calls below write.
@@ -57,6 +57,7 @@ Partial Public Class frmDesignerCal
                 AvailViewsDataTable.AcceptChanges()
             Catch ex As Exception
                 Dim sMessage As String = ""
+                LogError.Write(ex, "SavePreferences: EntityProject")
             End Try
 
             PreferencesCVP.SetValue("Calendar.Show.Cleared", IIf(chkShowCleared.Checked = True, "TRUE", "FALSE"))
