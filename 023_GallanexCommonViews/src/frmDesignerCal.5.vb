@@ -168,7 +168,9 @@ Partial Public Class frmDesignerCal
 
 
         Catch ex As Exception
-
+            LogError.Write(ex, "BindGoogleCalendar : ")
+            AddHandler GridEX_Google.CellValueChanged, New ColumnActionEventHandler(AddressOf GridEX_Google_CellValueChanged)
+            AddHandler GridEX_Google.LoadingRow, New RowLoadEventHandler(AddressOf GridEX_Google_LoadingRow)
         End Try
 
     End Sub
