@@ -201,17 +201,21 @@ Partial Public Class frmDesignerCal
     Private Sub lstOrder_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstOrder.DrawItem
         ' Background first, so the selection highlight sits under the text and swatch.
         e.DrawBackground()
-        e.Graphics.DrawString(CType(lstOrder.Items(e.Index), ObjectNamed).Name, e.Font, New System.Drawing.SolidBrush(e.ForeColor), e.Bounds.X, e.Bounds.Y)
+        If e.Index < 0 Then Exit Sub
+        Using foreBrush As New System.Drawing.SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(CType(lstOrder.Items(e.Index), ObjectNamed).Name, e.Font, foreBrush, e.Bounds.X, e.Bounds.Y)
+        End Using
 
         For Each o As DataRow In odsAvailUsers.Tables("Rules").Rows
             If CType(lstOrder.Items(e.Index), ObjectNamed).Name = o("Column2").ToString Then
                 ' Rows with no colour do not end the search. Only a painted row exits, so a later
                 ' row with the same name can still supply the colour.
                 If Not (o("FormatStyle_BackColor") Is DBNull.Value) Then
-                    Dim Backbrush As System.Drawing.Brush = New System.Drawing.SolidBrush(Color.FromArgb(CInt(o("FormatStyle_BackColor"))))
-                    ' The swatch starts 130 px in, leaving that strip for the name drawn above. On
-                    ' a 300 px wide item it is 170 px wide.
-                    e.Graphics.FillRectangle(Backbrush, New RectangleF(e.Bounds.X + 130, e.Bounds.Y, e.Bounds.Width - 130, e.Bounds.Height))
+                    Using Backbrush As System.Drawing.Brush = New System.Drawing.SolidBrush(Color.FromArgb(CInt(o("FormatStyle_BackColor"))))
+                        ' The swatch starts 130 px in, leaving that strip for the name drawn above. On
+                        ' a 300 px wide item it is 170 px wide.
+                        e.Graphics.FillRectangle(Backbrush, New RectangleF(e.Bounds.X + 130, e.Bounds.Y, e.Bounds.Width - 130, e.Bounds.Height))
+                    End Using
                     Exit For
                 End If
             End If
@@ -267,6 +271,7 @@ Partial Public Class frmDesignerCal
             ResourcesGroup.lbSelected.ValueMember = "Value"
 
             ResourcesGroup.ShowDialog()
+            ResourcesGroup.Dispose()
 
             '-Clean Up'
             odsResouces = LoadCalendarResourcesSetsFromXML(PreferencesCVP.xmlFileNameCalendarResourcesSets, PreferencesCVP.PreferenceFolderShared)

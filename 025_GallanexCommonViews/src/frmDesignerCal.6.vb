@@ -203,16 +203,20 @@ Partial Public Class frmDesignerCal
 
     Private Sub lstOrder_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstOrder.DrawItem
         e.DrawBackground()
-        e.Graphics.DrawString(CType(lstOrder.Items(e.Index), ObjectNamed).Name, e.Font, New SolidBrush(e.ForeColor), e.Bounds.X, e.Bounds.Y)
+        If e.Index < 0 Then Exit Sub
+        Using foreBrush As New SolidBrush(e.ForeColor)
+            e.Graphics.DrawString(CType(lstOrder.Items(e.Index), ObjectNamed).Name, e.Font, foreBrush, e.Bounds.X, e.Bounds.Y)
+        End Using
 
         For Each dr As DataRow In odsAvailUsers.Tables("Rules").Rows
             ' Users with no stored colour get no swatch, only the name.
             If CType(lstOrder.Items(e.Index), ObjectNamed).Name = dr.Item("Column2") AndAlso Not (dr.Item("FormatStyle_BackColor") Is System.DBNull.Value) Then
 
-                Dim brush As New SolidBrush(System.Drawing.Color.FromArgb(dr.Item("FormatStyle_BackColor")))
-                ' The swatch fills from 130 px to the right edge. The name is drawn first, so any
-                ' part of a name past that offset is painted over.
-                e.Graphics.FillRectangle(brush, New RectangleF(e.Bounds.X + 130, e.Bounds.Y, e.Bounds.Width - 130, e.Bounds.Height))
+                Using brush As New SolidBrush(System.Drawing.Color.FromArgb(dr.Item("FormatStyle_BackColor")))
+                    ' The swatch fills from 130 px to the right edge. The name is drawn first, so any
+                    ' part of a name past that offset is painted over.
+                    e.Graphics.FillRectangle(brush, New RectangleF(e.Bounds.X + 130, e.Bounds.Y, e.Bounds.Width - 130, e.Bounds.Height))
+                End Using
                 Exit For
             End If
         Next
@@ -268,6 +272,7 @@ Partial Public Class frmDesignerCal
             ' The sets are reloaded and the list rebuilt whatever the dialog result, so the list
             ' reflects whatever the builder saved.
             resourceSetBuilder.ShowDialog()
+            resourceSetBuilder.Dispose()
             Me.odsResouces = LoadCalendarResourcesSetsFromXML(PreferencesCVP.xmlFileNameCalendarResourcesSets, PreferencesCVP.PreferenceFolderShared)
             LoadListBoxOrder()
         End If
