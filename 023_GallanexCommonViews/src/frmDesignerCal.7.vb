@@ -210,6 +210,7 @@ Partial Public Class frmDesignerCal
         ' Shown modally, so this dialog waits until the details window is closed.
         Dim DlgMore As New frmAboutImpactMore(HostApplication, HostFramework, PreferencesToolkit)
         DlgMore.ShowDialog()
+        DlgMore.Dispose()
     End Sub
 
     Private Sub usrPnlRegistration_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -220,6 +221,7 @@ Partial Public Class frmDesignerCal
         ' Shown modally with the current plugin mode.
         Dim DlgAdminPanel As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
         DlgAdminPanel.ShowDialog()
+        DlgAdminPanel.Dispose()
 
     End Sub
 

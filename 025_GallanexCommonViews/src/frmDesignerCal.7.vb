@@ -352,6 +352,7 @@ Partial Public Class frmDesignerCal
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Dim [of] As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, PreferencesToolkit)
         [of].ShowDialog()
+        [of].Dispose()
     End Sub
 
 
@@ -361,6 +362,7 @@ Partial Public Class frmDesignerCal
     Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim oForm As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
         oForm.ShowDialog()
+        oForm.Dispose()
     End Sub
 
 #End Region
