@@ -95,9 +95,8 @@ Partial Public Class frmDesignerCal
 					intIndex = Me.cboDataEntry.Items.Count - 1
 				End If
 			Next
-			' With no .dly files this index is out of range and throws, so the selections below
-			' are skipped.
-			cboDataEntry.SelectedIndex = intIndex
+			' With no .dly files no layout is selected.
+			If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intIndex
 
 
 			' Sorting is turned on only after all items are in, and the selections below go by
@@ -112,6 +111,13 @@ Partial Public Class frmDesignerCal
             cboGroup2.Sorted = True
             cboGroup3.Sorted = True
             cboGroup4.Sorted = True
+
+            cboLabel1.SelectedItem = "(none)"
+            cboLabel2.SelectedItem = "(none)"
+            cboGroup1.SelectedItem = "(none)"
+            cboGroup2.SelectedItem = "(none)"
+            cboGroup3.SelectedItem = "(none)"
+            cboGroup4.SelectedItem = "(none)"
 
 			For Each cmbItem In cboStartDate.Items
 				' Start and end have no "(none)" entry, so with no matching name they keep no

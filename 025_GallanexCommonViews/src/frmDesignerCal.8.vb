@@ -99,9 +99,9 @@ Partial Public Class frmDesignerCal
             Next
             ' If no file matches the saved form name, the first file listed is selected.
             Dim intLoadDefault As Integer = 0
-            ' The layouts live per entity under the workgroup folder. A missing folder, or one
-            ' without .dly files, makes this or the SelectedIndex below throw, and then no
-            ' saved choice gets selected.
+            ' The layouts live per entity under the workgroup folder. A missing folder makes this
+            ' throw, and then no saved choice gets selected; with no .dly files no layout is
+            ' selected.
             For Each fi As FileInfo In (New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" & EntityName)).GetFiles("*.dly")
                 cboDataEntry.Items.Add(fi.Name)
                 ' File names are compared without regard to case.
@@ -109,7 +109,7 @@ Partial Public Class frmDesignerCal
                     intLoadDefault = cboDataEntry.Items.Count - 1
                 End If
             Next
-            cboDataEntry.SelectedIndex = intLoadDefault
+            If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intLoadDefault
             ' The layout list is never sorted, so the index chosen above still points at the
             ' same file.
             cboStartDate.Sorted = True
@@ -120,6 +120,13 @@ Partial Public Class frmDesignerCal
             cboGroup2.Sorted = True
             cboGroup3.Sorted = True
             cboGroup4.Sorted = True
+            ' Sorting clears the selection, so "(none)" is selected again before the saved choices.
+            cboLabel1.SelectedItem = "(none)"
+            cboLabel2.SelectedItem = "(none)"
+            cboGroup1.SelectedItem = "(none)"
+            cboGroup2.SelectedItem = "(none)"
+            cboGroup3.SelectedItem = "(none)"
+            cboGroup4.SelectedItem = "(none)"
 
             ' Matching is by display name. If names repeat, the last match wins, and with no
             ' match nothing is selected.
