@@ -581,9 +581,10 @@ Partial Public Class frmDesignerMobile
     Private Sub uiBtnAdvanced_Click(ByVal sender As Object, ByVal e As EventArgs) Handles uiBtnAdvanced.Click
 
         Try
-            Dim frm As New frmFormatStylesAdvanced
-            frm.Grid = Me.GridEx
-            frm.ShowDialog()
+            Using frm As New frmFormatStylesAdvanced
+                frm.Grid = Me.GridEx
+                frm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
