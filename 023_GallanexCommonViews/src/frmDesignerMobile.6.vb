@@ -92,6 +92,7 @@ Partial Public Class frmDesignerMobile
             mObjectNamed = CType(lbVisible.SelectedItem, ObjectNamed)
 
             'Move the item to new position
+            If intItemIndex < 1 Then Return
             mVisibleFields.Remove(mObjectNamed)
             ' The item is removed first, so the insert index counts positions in the list without
             ' it. The item at index 3 ends up at index 2.
@@ -120,6 +121,7 @@ Partial Public Class frmDesignerMobile
             mObjectNamed = CType(lbVisible.SelectedItem, ObjectNamed)
 
             'Move the item to new position
+            If intItemIndex >= mVisibleFields.Count - 1 Then Return
             mVisibleFields.Remove(mObjectNamed)
             ' After the removal the list is one shorter. From index 3 of 5 the insert at 4 equals
             ' Count, which appends the item.
@@ -436,24 +438,24 @@ Partial Public Class frmDesignerMobile
                         Case GallanexEnumorators.EntityViewMode.CommonAccountsCRM
                             Select Case Me.EntityTabMode
                                 Case GallanexEnumorators.EntityTabMode.Companies
-                                    Preferences.CurrentGridExLayoutFileName(EntityName, "CompanyView") = lstColumnSets.Items(0).Value
+                                    Preferences.CurrentGridExLayoutFileName(EntityName, "CompanyView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
                                 Case GallanexEnumorators.EntityTabMode.Contacts
-                                    Preferences.CurrentGridExLayoutFileName(EntityName, "ContactView") = lstColumnSets.Items(0).Value
+                                    Preferences.CurrentGridExLayoutFileName(EntityName, "ContactView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
                                 Case GallanexEnumorators.EntityTabMode.Groups
-                                    Preferences.CurrentGridExLayoutFileName(EntityName, "GroupsView") = lstColumnSets.Items(0).Value
+                                    Preferences.CurrentGridExLayoutFileName(EntityName, "GroupsView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
                                 Case GallanexEnumorators.EntityTabMode.Opportunities
-                                    Preferences.CurrentGridExLayoutFileName(EntityName, "OpportunitiesView") = lstColumnSets.Items(0).Value
+                                    Preferences.CurrentGridExLayoutFileName(EntityName, "OpportunitiesView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
 
                                 Case Else
-                                    Preferences.CurrentGridExLayoutFileName(EntityName, "GroupsView") = lstColumnSets.Items(0).Value
+                                    Preferences.CurrentGridExLayoutFileName(EntityName, "GroupsView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
                             End Select
                         Case GallanexEnumorators.EntityViewMode.CommonComponentView
-                            Preferences.CurrentGridExLayoutFileName(EntityName, "Component") = lstColumnSets.Items(0).Value
+                            Preferences.CurrentGridExLayoutFileName(EntityName, "Component") = lstColumnSets.Items(0).Value.ToString & ".Layout"
                         Case GallanexEnumorators.EntityViewMode.CommonListView
-                            Preferences.CurrentGridExLayoutFileName(EntityName, "ListView") = lstColumnSets.Items(0).Value
+                            Preferences.CurrentGridExLayoutFileName(EntityName, "ListView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
 
                         Case Else
-                            Preferences.CurrentGridExLayoutFileName(EntityName, "ListView") = lstColumnSets.Items(0).Value
+                            Preferences.CurrentGridExLayoutFileName(EntityName, "ListView") = lstColumnSets.Items(0).Value.ToString & ".Layout"
 
                     End Select
                     ' The grid is reloaded from whichever set is now current.
@@ -494,7 +496,12 @@ Partial Public Class frmDesignerMobile
                 ' error is logged, and the list is left as it was.
                 System.IO.File.Copy(strFileCopyFrom, strFileCopyTo)
                 PopulateColumSets()
-                lstColumnSets.SelectedItem = Gallanex.Common.Utilities.Strings.ProperCase(frmNewFile.txtLayoutName.Text.Trim)
+                For intIndex As Integer = 0 To lstColumnSets.Items.Count - 1
+                    If String.Compare(lstColumnSets.Items(intIndex).Value.ToString, frmNewFile.txtLayoutName.Text.Trim, True) = 0 Then
+                        lstColumnSets.SelectedItem = lstColumnSets.Items(intIndex)
+                        Exit For
+                    End If
+                Next
 
             End If
 
