@@ -151,9 +151,9 @@ Partial Public Class frmDesigner
 
             ' Failing to restore the position is ignored, so the grid stays usable without it.
             Try
-                ' -1 means no saved row. A row past RowCount is not restored.
+                ' -1 means no saved row. A row at or past RowCount is not restored.
                 If Not CurrentRow = -1 Then
-                    If Not GridEX_Conditions.RowCount < CurrentRow Then
+                    If GridEX_Conditions.RowCount > CurrentRow Then
                         GridEX_Conditions.Row = CurrentRow
                     End If
                 End If
@@ -494,6 +494,7 @@ Partial Public Class frmDesigner
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved." & vbCrLf & vbCrLf & ex.Message, "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Function
 

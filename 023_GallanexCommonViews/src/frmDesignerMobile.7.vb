@@ -145,7 +145,7 @@ Partial Public Class frmDesignerMobile
                 ' -1 means no saved row. A row is restored only when the grid has at least that
                 ' many rows.
                 If CurrentRow <> -1 Then
-                    If GridEX_Conditions.RowCount >= CurrentRow Then
+                    If GridEX_Conditions.RowCount > CurrentRow Then
                         GridEX_Conditions.Row = CurrentRow
                     End If
                 End If
@@ -316,7 +316,7 @@ Partial Public Class frmDesignerMobile
     End Sub
 
     ''' <summary>
-    ''' Returns False only when a typed value fails to convert. A null rule or a form that is not
+    ''' Returns False when a typed value fails to convert or the rule cannot be saved. A null rule or a form that is not
     ''' dirty returns True without saving anything.
     ''' </summary>
     Private Function SaveColorRule(ByVal cColor As myGridEXFormatCondition) As Boolean
@@ -452,6 +452,8 @@ Partial Public Class frmDesignerMobile
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved." & vbCrLf & vbCrLf & ex.Message, "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Return False
         End Try
 
     End Function

@@ -143,8 +143,9 @@ Partial Public Class frmDesigner
             Return True
 
         Catch Ex As Exception
-            ' After a logged exception the function falls through and returns False.
+            ' After a logged and shown exception the function falls through and returns False.
             LogError.Write(Ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved." & vbCrLf & vbCrLf & Ex.Message, "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Function
 

@@ -24,7 +24,7 @@ Partial Public Class frmDesigner
 
             Try
                 If Not m_CurrentRow = -1 Then
-                    If Not GridEX_Conditions.RowCount < m_CurrentRow Then
+                    If GridEX_Conditions.RowCount > m_CurrentRow Then
                         GridEX_Conditions.Row = m_CurrentRow
                     End If
                 End If
