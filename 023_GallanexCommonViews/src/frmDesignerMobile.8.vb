@@ -159,8 +159,9 @@ Partial Public Class frmDesignerMobile
             dsColorsRules.WriteXml(PreferencesEntity.ColorRulesFileName, XmlWriteMode.WriteSchema)
 
         Catch ex As Exception
-            ' Failures are only logged. The caller is not told that the file was not written.
+            ' Failures are logged and the form is left dirty, as the file was not written.
             LogError.Write(ex, "SaveColrRuleTable")
+            Me.IsDirty = True
         End Try
 
 
@@ -527,10 +528,6 @@ Partial Public Class frmDesignerMobile
         Try
             If SaveColorRule(_CurrentColorRule) Then
 
-                ' The grid only allows deletion around this explicit Delete call. It is turned
-                ' back off once the delete is done.
-                GridEX_Conditions.AllowDelete = InheritableBoolean.True
-
                 If GridEX_Conditions.GetRow IsNot Nothing Then
                     Dim messeg As String = "Remove the color rule named: '" + GridEX_Conditions.GetRow.DataRow.key + "' ?"
 
@@ -538,6 +535,9 @@ Partial Public Class frmDesignerMobile
                     ' the rule.
                     If MessageBox.Show(messeg, "I-Opportunity ", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
+                        ' The grid only allows deletion around this explicit Delete call. It is turned
+                        ' back off once the delete is done.
+                        GridEX_Conditions.AllowDelete = InheritableBoolean.True
                         GridEX_Conditions.Delete()
                         GridEX_Conditions.AllowDelete = InheritableBoolean.False
                         ' The list is written to the file just below, so nothing is left
