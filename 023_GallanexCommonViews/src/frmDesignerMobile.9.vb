@@ -96,7 +96,7 @@ Partial Public Class frmDesignerMobile
             System.Diagnostics.Process.Start(Path)
 
         Catch ex As Exception
-
+            Gallanex.Common.Utilities.LogError.Write(ex, "LinkLabel1_LinkClicked")
         End Try
 
 
