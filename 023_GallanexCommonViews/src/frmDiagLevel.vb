@@ -95,6 +95,9 @@ Public Class frmDiagLevel
             End If
 
         Catch ex As Exception
+            ' The current settings could not be read, so saving is not offered.
+            uibtnOK.Enabled = False
+            MessageBox.Show("Unable to read the diagnostic settings: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
