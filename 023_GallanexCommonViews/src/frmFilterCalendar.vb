@@ -82,7 +82,7 @@ Public Class frmFilterCalendar
 #Region "Frm Fill "
     ''' <summary>
     ''' Loads the dialog from the condition currently applied to Schedule. Any exception ends the
-    ''' fill early and is not logged.
+    ''' fill early and is logged.
     ''' </summary>
     Public Sub frmFilterFill()
         Try
@@ -116,10 +116,10 @@ Public Class frmFilterCalendar
                     ' Selects the saved rule whose Text contains the applied condition's Key.
                     GridEX_SavedFilters.Find(GridEX_SavedFilters.RootTable.Columns("Text"), Janus.Windows.GridEX.ConditionOperator.Contains, Schedule.FilterConditionApplied.Key, -1, 1)
 
-                    ' SetToAll stays True only when the tag matched none of the three kinds. The
-                    ' field condition is then loaded from the first nested condition, and only
+                    ' SetToAll stays True only when the tag matched none of the three kinds.
+                    ' Otherwise the field condition is loaded from the first nested condition, and only
                     ' when there is exactly one.
-                    If SetToAll Then
+                    If Not SetToAll Then
                         If Schedule.FilterConditionApplied.Conditions.Count = 1 Then
 
                             txtValue1.Text = Schedule.FilterConditionApplied.Conditions(0).Value1.ToString
@@ -162,11 +162,12 @@ Public Class frmFilterCalendar
             Else
                 chkShowFilterPanel.Checked = Me.usrViewCalendar.UiPanelManager1.FindPanel("uiPanelFilters").Visible
             End If
-            ' Attached only after Checked is set, so the initial value does not close the panel or
-            ' save the layout.
-            AddHandler chkShowFilterPanel.CheckedChanged, AddressOf chkShowFilterPanel_CheckedChanged
         Catch ex As Exception
+            LogError.Write(ex, "frmFilterFill")
         End Try
+        ' Attached only after Checked is set, so the initial value does not close the panel or
+        ' save the layout.
+        AddHandler chkShowFilterPanel.CheckedChanged, AddressOf chkShowFilterPanel_CheckedChanged
 
     End Sub
 
@@ -280,7 +281,8 @@ Public Class frmFilterCalendar
 
     ''' <summary>
     ''' Numbers and dates are parsed with the current culture. Other column types are returned as
-    ''' text. A failed parse is logged and gives Nothing as the value.
+    ''' text. A failed parse of empty text gives Nothing as the value; a failed parse of other text
+    ''' is logged, shown to the user and thrown again.
     ''' </summary>
     Private Function ParseText(ByVal text As String, ByVal column As GridEXColumn) As Object
         Try
@@ -297,6 +299,10 @@ Public Class frmFilterCalendar
             End If
         Catch ex As Exception
             LogError.Write(ex, "ParseText")
+            If text <> String.Empty Then
+                MessageBox.Show("'" & text & "' is not a valid value for " & column.Caption & ".", "I-Calendar", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Throw
+            End If
         End Try
         Return Nothing
     End Function
@@ -321,6 +327,7 @@ Public Class frmFilterCalendar
             If UiRadioBtnContact.Checked Then
                 ' Syncs the column into the task list grid before Schedule.Fields is read for it.
                 Gallanex.Common.Classes.Activities.SyncColumnsInGridex("ScheduledWith", usrViewCalendar.GridExTaskList)
+                Schedule.RetrieveFields()
                 ' With no schedule fields, ggschedulefilter stays the empty condition created
                 ' above rather than Nothing.
                 If Schedule.Fields.Count <> 0 Then
@@ -359,9 +366,9 @@ Public Class frmFilterCalendar
                         Or txtValue1.Text <> String.Empty Then
                     Dim value0 As Object = ParseText(txtValue1.Text, column0)
                     Dim value1 As Object = Nothing
-                    ' The second value is parsed only while txtValue2 is enabled. Otherwise it is
+                    ' The second value is parsed only for Between and NotBetween. Otherwise it is
                     ' an empty string.
-                    If txtValue2.Enabled Then
+                    If twoValues Then
                         value1 = ParseText(txtValue2.Text, column0)
                     Else
                         value1 = String.Empty

@@ -126,8 +126,8 @@ Public Class frmFilterCalendar
             If Not m_Schedule.FilterConditionApplied Is Nothing Then
                 If m_Schedule.FilterConditionApplied.Value2.ToString.Substring(0, 6).ToUpper = "STATIC" Then
                     ' Each recognised static kind clears this flag again. The field, operator and
-                    ' values below are therefore restored only when Value2 starts with STATIC but
-                    ' is none of the three known kinds.
+                    ' values below are restored from the nested field condition of a recognised
+                    ' static filter.
                     blnIsStaticFilterConditionApplied = True
                     Select Case m_Schedule.FilterConditionApplied.Value2.ToString.ToUpper
                         Case "STATIC:CONTACTS"
@@ -151,7 +151,7 @@ Public Class frmFilterCalendar
                     'Select the saved filter in the grid
                     GridEX_SavedFilters.Find(GridEX_SavedFilters.RootTable.Columns("Text"), Janus.Windows.GridEX.ConditionOperator.Contains, m_Schedule.FilterConditionApplied.Key, -1, Janus.Windows.GridEX.RowFindType.AnyCell)
 
-                    If blnIsStaticFilterConditionApplied = True AndAlso m_Schedule.FilterConditionApplied.Conditions.Count = 1 Then
+                    If blnIsStaticFilterConditionApplied = False AndAlso m_Schedule.FilterConditionApplied.Conditions.Count = 1 Then
                         txtValue1.Text = m_Schedule.FilterConditionApplied.Conditions(0).Value1.ToString
                         txtValue2.Text = m_Schedule.FilterConditionApplied.Conditions(0).Value2.ToString
                         cboOperator.SelectedItem = m_Schedule.FilterConditionApplied.Conditions(0).ConditionOperator
@@ -193,12 +193,12 @@ Public Class frmFilterCalendar
                 chkShowFilterPanel.Checked = usrViewCalendar.UiPanelManager1.FindPanel("uiPanelFilters").Visible
             End If
 
-            'Signup to checkchanged event on checkbox after checking is updated
-            AddHandler chkShowFilterPanel.CheckedChanged, AddressOf chkShowFilterPanel_CheckedChanged
-
         Catch ex As Exception
-
+            Gallanex.Common.Utilities.LogError.Write(ex, "frmFilterFill")
         End Try
+
+        'Signup to checkchanged event on checkbox after checking is updated
+        AddHandler chkShowFilterPanel.CheckedChanged, AddressOf chkShowFilterPanel_CheckedChanged
     End Sub
 
     ' ======================================================================
@@ -409,9 +409,13 @@ Public Class frmFilterCalendar
             End If
 
         Catch ex As Exception
-            ' A value that fails to parse is logged and the function returns Nothing, which then
-            ' becomes the condition value.
+            ' Empty text that fails to parse gives Nothing as the condition value. Other text
+            ' that fails is logged, shown to the user and thrown again, so no filter is applied.
             Gallanex.Common.Utilities.LogError.Write(ex, "ParseText")
+            If text <> String.Empty Then
+                MessageBox.Show("'" & text & "' is not a valid value for " & column.Caption & ".", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Throw
+            End If
         End Try
 
 
@@ -450,8 +454,8 @@ Public Class frmFilterCalendar
                 ' refreshed field list is read after the sync. Swapping the two would read the
                 ' fields first.
                 Classes.Activities.SyncColumnsInGridex("ScheduledWith", usrViewCalendar.GridExTaskList)
+                m_Schedule.RetrieveFields()
 
-                ' Unlike the company and group branches, this one does not call RetrieveFields.
                 ' With no fields loaded, the empty condition created above is what gets applied,
                 ' and the function returns True.
                 If m_Schedule.Fields.Count <> 0 Then
@@ -503,8 +507,8 @@ Public Class frmFilterCalendar
                     ' one.
                     Dim val1, val2 As Object
                     val1 = Me.ParseText(txtValue1.Text, column)
-                    'Handle when second value is nothing
-                    If txtValue2.Enabled Then
+                    'Handle when second value is nothing: it is parsed only for Between and NotBetween
+                    If twoValues Then
                         val2 = Me.ParseText(txtValue2.Text, column)
                     Else
                         val2 = String.Empty
