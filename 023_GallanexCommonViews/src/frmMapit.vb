@@ -28,6 +28,7 @@ Public Class frmMapit
     Private fldSPsotCode As ContactFieldDescriptor
     Private fldCountry As ContactFieldDescriptor
     Private fldIsUser As ContactFieldDescriptor
+    Private gDriveItDefault As Boolean
 
     Private Property ContactListFrom() As ContactList
         Get
@@ -89,6 +90,7 @@ Public Class frmMapit
             If MapItDefault Then
                 MapIt(TextBoxCommandStart.TextBox.Text, TextBoxCommandEnd.TextBox.Text)
             Else
+                gDriveItDefault = True
                 DriveIt(TextBoxCommandStart.TextBox.Text, TextBoxCommandEnd.TextBox.Text)
             End If
         Catch ex As Exception
@@ -178,7 +180,7 @@ Public Class frmMapit
 
     Private Sub frmMap_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If TextBoxCommandEnd.TextBox.Text = String.Empty Then
+        If TextBoxCommandEnd.TextBox.Text = String.Empty AndAlso Not gDriveItDefault Then
             MapIt(Me.TextBoxCommandStart.TextBox.Text, Me.TextBoxCommandStart.TextBox.Text)
         Else
             DriveIt(Me.TextBoxCommandStart.TextBox.Text, Me.TextBoxCommandEnd.TextBox.Text)
@@ -359,11 +361,15 @@ Public Class frmMapit
     End Sub
 
     ''' <summary>
-    ''' The grid is rebuilt so the Show Users filter is applied to the activity's contacts.
+    ''' The grid is rebuilt so the Show Users filter is applied to the activity's or contact list's contacts.
     ''' </summary>
     Private Sub CheckBoxCommand1_CheckedChanged(ByVal sender As System.Object, ByVal e As Janus.Windows.Ribbon.CommandEventArgs) Handles CheckBoxCommand1.CheckedChanged
 
-        PopulatGridExFromActivity()
+        If Me.Activity IsNot Nothing Then
+            PopulatGridExFromActivity()
+        ElseIf Me.ContactListTo IsNot Nothing Then
+            PopulatGridExFromContactList()
+        End If
     End Sub
 
     Private Function MapIt(ByVal strStreet As String, ByVal strCity As String, ByVal strState As String, ByVal strZip As String, ByVal strCountry As String) As Boolean
@@ -429,7 +435,7 @@ Public Class frmMapit
 
     Private Function MapIt(ByVal frmaddr As String, ByVal toaddr As String) As Boolean
         Try
-            ' The stops grid is hidden in this single-map view. DriveIt shows it again.
+            ' The stops grid is hidden in this single-map view. DriveIt shows it again when the grid has rows.
             Me.pnlActivity.Visible = False
             Dim str As String = String.Empty
             For i = 0 To Me.GridExLocations.RowCount - 1
@@ -437,6 +443,7 @@ Public Class frmMapit
                 ' starts with a space, and every location is a stop.
                 str = str & " " & "to:" & Classes.GeoCode.GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact"), Me.HostFramework)
             Next
+            If str = String.Empty Then str = frmaddr
 
             WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str))
             Return True
@@ -448,7 +455,7 @@ Public Class frmMapit
 
     Private Function DriveIt(ByVal strStart As String, ByVal strEnd As String) As Boolean
         Try
-            Me.pnlActivity.Visible = True
+            Me.pnlActivity.Visible = Me.GridExLocations.RowCount > 0
             Dim str As String = String.Empty
             ' The query is "from:<start>" followed by " to:<address>" for each grid row in display
             ' order, so the stop order in the grid is the route order.
@@ -456,6 +463,7 @@ Public Class frmMapit
             For i = 0 To Me.GridExLocations.RowCount - 1
                 str = str & " " & "to:" & Classes.GeoCode.GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact"), Me.HostFramework)
             Next
+            If Me.GridExLocations.RowCount = 0 AndAlso strEnd <> String.Empty Then str = str & " " & "to:" & strEnd
 
             WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str))
             Return True

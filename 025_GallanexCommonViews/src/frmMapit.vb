@@ -483,7 +483,7 @@ Public Class frmMapit
     End Function
     ''' <summary>
     ''' Builds the same "from: ... to: ..." query as the two-string MapIt, from the Start text box
-    ''' and the grid rows.
+    ''' and the grid rows, or from the Start and End text boxes when the grid is empty.
     ''' </summary>
     Private Function DriveIt(ByVal strStart As String, ByVal strEnd As String) As Boolean
         Dim bSuccess As Boolean
@@ -503,6 +503,7 @@ Public Class frmMapit
                 For urk = 0 To GridExLocations.RowCount - 1
                     Adress = Adress + " to:" + GetContactAddress(GridExLocations.GetRow(urk).DataRow.Row.Item("ACTContact"))
                 Next
+                If GridExLocations.RowCount = 0 AndAlso strEnd <> String.Empty Then Adress = Adress + " to:" + strEnd
                 WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", Adress))
             End If
 
