@@ -75,6 +75,7 @@ Public Class frmNewTableName
             End If
         Catch ex As Exception
             LogError.Write(ex, "uiBtnSave_Click")
+            Exit Sub
         End Try
 
         DialogResult = System.Windows.Forms.DialogResult.OK

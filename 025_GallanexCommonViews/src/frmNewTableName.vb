@@ -90,6 +90,7 @@ Public Class frmNewTableName
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "uiBtnSave_Click")
+            Exit Sub
         End Try
 
         DialogResult = DialogResult.OK
