@@ -223,7 +223,7 @@ Public Class frmNextNumber
                 ' For field series, LastNumber advances only when a prefix precedes the token; a
                 ' token-only value such as "<<Company>>" is saved unchanged.
                 If Not GridEX1.GetRow.DataRow.item("LastNumber").ToString.StartsWith("<<") Then
-                    GridEX1.GetRow.DataRow.item("LastNumber") = Utilities.Numbers.GetNextNumber(GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.item("LastNumber").indexof("<<"))) + " - " + GridEX1.GetRow.DataRow.item("LastNumber").substring(GridEX1.GetRow.DataRow.item("LastNumber").indexof("<<"))
+                    GridEX1.GetRow.DataRow.item("LastNumber") = Utilities.Numbers.GetNextNumber(GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.item("LastNumber").indexof("<<"))) + GridEX1.GetRow.DataRow.item("LastNumber").substring(GridEX1.GetRow.DataRow.item("LastNumber").indexof("<<"))
                 End If
             Else
                 ' The shown value becomes the new LastNumber, so the next open counts on from it.
