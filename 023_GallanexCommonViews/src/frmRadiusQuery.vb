@@ -119,8 +119,11 @@ Public Class frmRadiusQuery
             'Try to load the criteria file
             Dim stream As FileStream = New FileStream(RadiusQueryFileName, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.Inheritable)
             ' OpenOrCreate means a missing file is created empty here and loaded as is.
-            aryCriteria = HostFramework.Lookups.LoadLookupCriteria(stream)
-            stream.Close()
+            Try
+                aryCriteria = HostFramework.Lookups.LoadLookupCriteria(stream)
+            Finally
+                stream.Close()
+            End Try
             stream = Nothing
 
             Me.HostApplication.UILookupManager.ShowAdvancedQuery(aryCriteria)
