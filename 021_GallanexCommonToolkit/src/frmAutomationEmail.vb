@@ -382,7 +382,11 @@ Public Class frmAutomationEmail
             Else
                 ' Non-digits are stripped before conversion. For example, "1,000" becomes 1000,
                 ' which is over 300 and asks for confirmation.
-                Dim iAutoSendCount = Convert.ToInt32(Strings.StripNonNumeric(numAutoSendCount.Text))
+                Dim iAutoSendCount As Integer
+                If Not Integer.TryParse(Strings.StripNonNumeric(numAutoSendCount.Text), iAutoSendCount) Then
+                    MessageBox.Show("You need to enter a send limit to continue.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Return
+                End If
                 If iAutoSendCount > 300 Then
                     'check if they really want to send all of them
                     If MessageBox.Show("You want to set your limit to " & iAutoSendCount.ToString & "?" & vbCr & vbCr & "Your email account may get shut down for spamming.", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then

@@ -11,7 +11,7 @@ Imports Xunit
 ''' </summary>
 Public Class CampaignTests
 
-    Private Shared Function Part(ByVal form As Object, ByVal name As String) As Object
+    Friend Shared Function Part(ByVal form As Object, ByVal name As String) As Object
         Return form.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(form, Nothing)
     End Function
 

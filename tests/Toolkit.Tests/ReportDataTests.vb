@@ -31,7 +31,7 @@ Public Class ReportDataTests
     ''' Acts once on the first shown window of the type named (polled on the UI thread, as a modal loop runs); a window the
     ''' action fails on is closed, so that its modal loop ends and the test fails instead of waiting.
     ''' </summary>
-    Private Shared Sub OnWindow(ByVal TypeName As String, ByVal Action As Action(Of Form))
+    Friend Shared Sub OnWindow(ByVal TypeName As String, ByVal Action As Action(Of Form))
         Dim T As New Timer With {.Interval = 150}
         Dim Started As Date = Now
         AddHandler T.Tick, Sub()
