@@ -10,7 +10,7 @@ Imports Xunit
 ''' </summary>
 Public Class GenericViewTests
 
-    Private Shared Function LogOn(Optional ByVal Edit As Action(Of XElement) = Nothing) As Act.UI.ActApplication
+    Friend Shared Function LogOn(Optional ByVal Edit As Action(Of XElement) = Nothing) As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(GenericViewTests).Assembly.Location), "sample.xml"), File)
         If Edit IsNot Nothing Then

@@ -11,15 +11,6 @@ Imports Xunit
 ''' </summary>
 Public Class SettingsWindowMendsTests
 
-    Private Shared Function LogOn() As Act.UI.ActApplication
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(SettingsWindowMendsTests).Assembly.Location), "sample.xml"), File)
-        Dim App As New Act.UI.ActApplication
-        App.Show()
-        App.Logon(File, "Alex Reed", "")
-        Return App
-    End Function
-
     Private Shared Function Folder() As String
         Return Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
     End Function
@@ -30,7 +21,7 @@ Public Class SettingsWindowMendsTests
     ''' </summary>
     <Fact>
     Public Sub AdministratorPanelWritesNoUsersModulesIntoAnotherUsersFile()
-        Dim App As Act.UI.ActApplication = LogOn()
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Dim Users As String = App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\Impact\Users\"
             Directory.CreateDirectory(Users)
@@ -71,7 +62,7 @@ Public Class SettingsWindowMendsTests
     ''' </summary>
     <Fact>
     Public Sub WordAddOnStaysUnregisteredWhenItsRegistrationFails()
-        Dim App As Act.UI.ActApplication = LogOn()
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Dim Preferences As New Preferences_Impact(Folder(), App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString())
             Preferences.SetValue("IsRegistered:adxLoader.dll", "FALSE")
@@ -94,7 +85,7 @@ Public Class SettingsWindowMendsTests
     ''' </summary>
     <Fact>
     Public Sub UseEnhancedEnablesTheSelectedActivityTypesRule()
-        Dim App As Act.UI.ActApplication = LogOn()
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Dim Workgroup As String = App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString()
             Dim Prefs As String = Folder()
