@@ -57,7 +57,6 @@ Public Class Numbers
 
                 ' A Key_Chars of zero or less skips the loop and returns an empty string.
                 For i = 1 To Key_Chars
-                    Randomize()
                     RandomFraction = SecureFraction()
                     ' Starting at -1 makes each While below run at least once.
                     RandomPosition = -1

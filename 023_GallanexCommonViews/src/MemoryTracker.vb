@@ -17,11 +17,6 @@ Public Class MemoryTracker
     Private mRefresh As eRefresh = eRefresh.Fast
     Const intDivision As Integer = 2
     Private mGrid As Integer = 12
-    ''' <summary>
-    ''' This is the entry assembly's simple name, the text before the first comma of its full
-    ''' name. Processes are looked up by this name.
-    ''' </summary>
-    Private ACTProcessName = System.Reflection.Assembly.GetEntryAssembly.ToString.Substring(0, System.Reflection.Assembly.GetEntryAssembly.ToString.IndexOf(","))
     Private BaseLineMemoryUsage As Int32 = 0
     Private CurrentMemoryUsage As Int32 = 0
     Private CurrentMemoryUsageString As String = "NA"

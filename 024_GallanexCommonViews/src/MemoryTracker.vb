@@ -27,11 +27,6 @@ Public Class MemoryTracker
     ''' </summary>
     Private Const intDivision As Integer = 2
     Private mGrid As Integer = 12
-    ''' <summary>
-    ''' This is the entry assembly's simple name, the text before the first comma of its full name.
-    ''' It is used to look up the host process by name.
-    ''' </summary>
-    Private ACTProcessName As Object = System.Reflection.Assembly.GetEntryAssembly.ToString.Substring(0, System.Reflection.Assembly.GetEntryAssembly.ToString.IndexOf(","))
     Private BaseLineMemoryUsage As Integer = 0
     Private CurrentMemoryUsage As Integer = 0
     Private CurrentMemoryUsageString As String = "NA"

@@ -12,11 +12,6 @@ Public Class MemoryTracker
 #Region "Private Variables"
 
     ''' <summary>
-    ''' The entry assembly's full name starts with the simple name followed by a comma. The text
-    ''' before that comma is used as the process name.
-    ''' </summary>
-    Private ACTProcessName As Object = Reflection.Assembly.GetEntryAssembly().ToString().Substring(0, Reflection.Assembly.GetEntryAssembly().ToString().IndexOf(","))
-    ''' <summary>
     ''' Zero means no baseline yet. The first RefreshGraph call sets it.
     ''' </summary>
     Private BaseLineMemoryUsage As Integer = 0

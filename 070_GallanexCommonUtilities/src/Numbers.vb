@@ -174,8 +174,6 @@ Public Class Numbers
                     Dim LetChar As String
                     Dim RandDouble As Single
 
-                    ' Reseed the randomization scheme.
-                    Randomize()
                     RandDouble = SecureFraction()
                     RandNum = -1
 

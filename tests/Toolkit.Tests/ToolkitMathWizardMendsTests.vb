@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Toolkit
@@ -14,7 +13,7 @@ Public Class ToolkitMathWizardMendsTests
         Dim App = ToolkitMathMendsTests.Logon()
         Try
             Using Wizard As New frmMathWizard(App, App.ActFramework, ACTData.ACTTableName.Contact, "Contact", Nothing, 0)
-                Dim Another = CType(Wizard.GetType().GetProperty("RadioButton2", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Wizard), RadioButton)
+                Dim Another = CType(CampaignTests.Part(Wizard, "RadioButton2"), RadioButton)
                 Another.Checked = True
                 Assert.StartsWith("SetValue(""Contact"" , ""Field1"", ", Wizard.formula)
             End Using

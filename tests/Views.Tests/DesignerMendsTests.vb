@@ -17,10 +17,7 @@ Public Class DesignerMendsTests
     <Fact>
     Public Sub DesignerWithNoVirtualModeSavedShowsAndSavesTheDefault()
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(DesignerMendsTests).Assembly.Location), "sample.xml"), File)
-        Dim App As New Act.UI.ActApplication
-        App.Logon(File, "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Dim Prefs As New Preferences_Impact(Folder, "", "Sample")
             Prefs.SharedPreferences = False
