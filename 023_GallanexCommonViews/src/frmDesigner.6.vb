@@ -480,10 +480,10 @@ Partial Public Class frmDesigner
                         txtValue1Color.Focus()
                         txtValue1Color.BackColor = SystemColors.Info
                     Else
-                        ' Saving clears IsDirty, which also disables Save. The conditions grid is
-                        ' refreshed to show the changed rule.
-                        ColorSaveColorRuleTable()
+                        ' Saving clears IsDirty, which also disables Save, and a failed write sets
+                        ' it again. The conditions grid is refreshed to show the changed rule.
                         IsDirty = False
+                        ColorSaveColorRuleTable()
                         GridEX_Conditions.Refresh()
                     End If
 

@@ -163,12 +163,9 @@ Partial Public Class frmDesignerCal
             Arrays.SortObjectCol(vSortGEX, 0, vSortGEX.Count - 1, "SortID")
             GridEX_Google.SetDataBinding(vSortGEX, "")
 
-            AddHandler GridEX_Google.CellValueChanged, New ColumnActionEventHandler(AddressOf GridEX_Google_CellValueChanged)
-            AddHandler GridEX_Google.LoadingRow, New RowLoadEventHandler(AddressOf GridEX_Google_LoadingRow)
-
-
         Catch ex As Exception
             LogError.Write(ex, "BindGoogleCalendar : ")
+        Finally
             AddHandler GridEX_Google.CellValueChanged, New ColumnActionEventHandler(AddressOf GridEX_Google_CellValueChanged)
             AddHandler GridEX_Google.LoadingRow, New RowLoadEventHandler(AddressOf GridEX_Google_LoadingRow)
         End Try

@@ -435,11 +435,11 @@ Partial Public Class frmDesignerMobile
                         txtValue1Color.BackColor = SystemColors.Info
                     Else
 
+                        ' Clearing the flag also disables Save; a failed write sets it again. The
+                        ' grid is refreshed so it shows the saved rule.
+                        IsDirty = False
                         ColorSaveColorRuleTable()
 
-                        ' Clearing the flag also disables Save. The grid is refreshed so it shows
-                        ' the saved rule.
-                        IsDirty = False
                         Me.GridEX_Conditions.Refresh()
 
                     End If

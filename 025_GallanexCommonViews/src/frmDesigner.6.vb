@@ -136,9 +136,9 @@ Partial Public Class frmDesigner
             End If
 
             ' This is reached only after every check has passed, so rejected input never reaches
-            ' the file.
-            Call ColorSaveColorRuleTable()
+            ' the file. A failed write marks the form dirty again.
             IsDirty = False
+            Call ColorSaveColorRuleTable()
             GridEX_Conditions.Refresh()
             Return True
 

@@ -149,8 +149,8 @@ Partial Public Class frmDesignerCal
     Private Sub BindGoogleCalendar()
         Try
             ' Handlers are detached while the grid is rebound so that binding does not run
-            ' CellValueChanged, which writes the preferences file. They are attached again after
-            ' SetDataBinding, or in the catch when the load or binding fails.
+            ' CellValueChanged, which writes the preferences file. They are attached again once
+            ' the binding is done, also when the load or binding fails.
             RemoveHandler Me.GridEX_Google.CellValueChanged, AddressOf GridEX_Google_CellValueChanged
             RemoveHandler GridEX_Google.LoadingRow, AddressOf Me.GridEX_Google_LoadingRow
 
@@ -170,11 +170,9 @@ Partial Public Class frmDesignerCal
 
             GridEX_Google.SetDataBinding(colGoogleCalendarList, "")
 
-            AddHandler Me.GridEX_Google.CellValueChanged, AddressOf GridEX_Google_CellValueChanged
-            AddHandler GridEX_Google.LoadingRow, AddressOf Me.GridEX_Google_LoadingRow
-
         Catch ex As Exception
             LogError.Write(ex, "BindGoogleCalendar : ")
+        Finally
             AddHandler Me.GridEX_Google.CellValueChanged, AddressOf GridEX_Google_CellValueChanged
             AddHandler GridEX_Google.LoadingRow, AddressOf Me.GridEX_Google_LoadingRow
         End Try
