@@ -170,9 +170,10 @@ Partial Public Class UsrViewTaskList
                 mnuDocuments1.CommandStyle = CommandStyle.Image
                 mnuColor2.CommandStyle = CommandStyle.Image
             End If
-            AddHandlersToolbar()
         Catch ex As Exception
 
+        Finally
+            AddHandlersToolbar()
         End Try
     End Sub
     Private Sub AddHandlersToolbar()

@@ -173,9 +173,10 @@ Partial Public Class UsrViewTaskList
                 mnuDocuments1.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Text
                 mnuColor2.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Text
             End If
-            AddHandlersToolbar()
         Catch ex As Exception
 
+        Finally
+            AddHandlersToolbar()
         End Try
 
     End Sub

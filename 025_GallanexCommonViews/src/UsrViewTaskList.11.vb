@@ -214,9 +214,10 @@ Partial Public Class UsrViewTaskList
                 mnuColor2.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.ImageAndText
             End If
             '</nSize>
-            AddHandlersToolbar()
         Catch ex As Exception
 
+        Finally
+            AddHandlersToolbar()
         End Try
     End Sub
 
@@ -461,11 +462,10 @@ Partial Public Class UsrViewTaskList
             Dim FieldForm As New frmSelectColumnsTaskList(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, EntityNameProject, Nothing)
             FieldForm.pnlOptionsVisible = False
             FieldForm.btnOptionsVisible = False
-            If FieldForm.ShowDialog <> DialogResult.Cancel Then
-                usrGridEXActivities.GridEXAddHandlers()
+            Dim Result As DialogResult = FieldForm.ShowDialog
+            usrGridEXActivities.GridEXAddHandlers()
+            If Result <> DialogResult.Cancel Then
                 RefreshTaskListPlus()
-            Else
-                usrGridEXActivities.GridEXAddHandlers()
             End If
         Catch ex As Exception
             LogError.Write(ex, "GridExShowFields")
