@@ -159,6 +159,7 @@ Public Class frmRecordHistory
          Next
 
          cboRegarding.Text = History.Regarding
+         UiChkPrivate.Checked = History.IsPrivate
 
          ' Details starting with "{\rtf" load as RTF, text starting with "<" is converted to plain
          ' text, and anything else is plain text. Save always writes TextRTF, so an edited entry
@@ -478,18 +479,26 @@ Public Class frmRecordHistory
 
          'Create Attachment
          Dim attach As Act.Framework.SupplementalFiles.Attachment = Nothing
-         ' An attachment is only created when the box text is an existing file path. Otherwise
+         ' An attachment is created when the box text is an existing file path. When editing and
+         ' the box still shows the stored display name, the stored attachment is kept. Otherwise
          ' Nothing is passed, and the saved entry has no attachment.
          If System.IO.File.Exists(attachPath) Then
             attach = HostFramework.SupplementalFileManager.CreateAttachment(SupplementalFiles.AttachmentMate.File, attachPath, attachFullName, False)
+         ElseIf Not lAddingNew AndAlso txtAttachments.Text = History.AttachmentDisplayName Then
+            attach = History.Attachment
          End If
+
+         Dim startDate As Date = CalcboDate.Value.Date + CalcboTime.Value.TimeOfDay
 
          'Create new history on disk
          If lAddingNew Then
             Dim newHistory As Act.Framework.Histories.History = _
                HostFramework.Histories.CreateHistory(cContactList, Guid.Empty, _
                DirectCast(cboResults.SelectedItem, HistoryType), _
-               False, Date.Now, Date.Now, regarding, details, attach)
+               UiChkPrivate.Checked, startDate, startDate + TotalTimeSpan, regarding, details, attach)
+            If Not cboUsers.SelectedItem Is Nothing Then
+               newHistory.ManageUserID = DirectCast(cboUsers.SelectedItem, AvailUser).Key
+            End If
             newHistory.Update()
 
             Return True
@@ -513,8 +522,8 @@ Public Class frmRecordHistory
          ' and the outer Catch logs the error and returns False.
          newHistory2.ManageUserID = DirectCast(cboUsers.SelectedItem, AvailUser).Key
          newHistory2.Regarding = cboRegarding.Text
-         newHistory2.StartTime = CalcboDate.Value
-         newHistory2.EndTime = CalcboDate.Value + TotalTimeSpan
+         newHistory2.StartTime = startDate
+         newHistory2.EndTime = startDate + TotalTimeSpan
 
          newHistory2.Update()
 
@@ -572,7 +581,9 @@ Public Class frmRecordHistory
 
          MessageBox.Show("Not implimented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-         History.Attachment = attach
+         If Not attach Is Nothing Then
+            History.Attachment = attach
+         End If
          History.Update()
 
          Return False
@@ -754,15 +765,18 @@ Public Class frmRecordHistory
       ' frmRecordHistoryOptions
       Dim optionsForm As New frmRecordHistoryOptions(HostApplication, HostFramework, Preferences)
       optionsForm.ShowDialog(HostApplication)
+      optionsForm.Dispose()
       ' Reloads thresholds and rounding so changes made in the options form apply from the next
       ' tick.
       SetTimerPreferences()
    End Sub
 
    Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-      ' Folds the time since StartTime into the total before saving. Save reads TotalTimeSpan only
-      ' in the replace path, for EndTime.
-      TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+      ' While the timer runs, folds the time since StartTime into the total before saving. Save
+      ' reads TotalTimeSpan for EndTime.
+      If Timer1.Enabled Then
+         TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+      End If
       If Save() Then
          Me.DialogResult = Windows.Forms.DialogResult.OK
          Me.Close()

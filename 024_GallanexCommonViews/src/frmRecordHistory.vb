@@ -138,7 +138,7 @@ Partial Public Class frmRecordHistory
             Me.cboRegarding.Text = ""
 
             ' Elapsed time counts from dialog load even when the timer is not auto-run, because
-            ' both OK handlers add Now minus StartTime to TotalTimeSpan.
+            ' the OK Company handler adds Now minus StartTime to TotalTimeSpan.
             StartTime = System.DateTime.Now
 
             'Set Timer Mode
@@ -326,7 +326,11 @@ Partial Public Class frmRecordHistory
             'Add history to contact
             If lAddingNew Then
                 Dim NewHistory As Act.Framework.Histories.History
-                NewHistory = HostFramework.Histories.CreateHistory(cContactList, Guid.Empty, Me.cboResults.SelectedItem, False, System.DateTime.Now, System.DateTime.Now, sRegarding, sDetails, attachment)
+                Dim dStart As Date = Me.CalcboDate.Value.Date + Me.CalcboTime.Value.TimeOfDay
+                NewHistory = HostFramework.Histories.CreateHistory(cContactList, Guid.Empty, Me.cboResults.SelectedItem, Me.UiChkPrivate.Checked, dStart, dStart + Me.TotalTimeSpan, sRegarding, sDetails, attachment)
+                If Not Me.cboUsers.SelectedItem Is Nothing Then
+                    NewHistory.ManageUserID = CType(Me.cboUsers.SelectedItem, Act.Framework.ActivityAvailUsers.AvailUser).Key
+                End If
 
                 NewHistory.Update()
 
@@ -337,7 +341,9 @@ Partial Public Class frmRecordHistory
 
             MessageBox.Show("Not implimented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
-            Me.History.Attachment = attachment
+            If Not attachment Is Nothing Then
+                Me.History.Attachment = attachment
+            End If
 
             Me.History.Update()
 
@@ -394,7 +400,9 @@ Partial Public Class frmRecordHistory
             MessageBox.Show("Not implimented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
 
-            Me.History.Attachment = attachment
+            If Not attachment Is Nothing Then
+                Me.History.Attachment = attachment
+            End If
             Me.History.Update()
 
         Catch ex As Exception
@@ -481,6 +489,7 @@ Partial Public Class frmRecordHistory
     Private Sub UiBtnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSettings.Click
         Dim frmSettings As New frmRecordHistoryOptions
         frmSettings.ShowDialog(HostApplication)
+        frmSettings.Dispose()
         ' Timer preferences are reloaded after the options dialog so changed thresholds and
         ' colours apply at once.
         Call SetTimerPreferences()
@@ -488,8 +497,11 @@ Partial Public Class frmRecordHistory
     End Sub
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-        ' The segment since the last StartTime is added before the history is written.
-        Me.TotalTimeSpan = TotalTimeSpan.Add(System.DateTime.Now.Subtract(StartTime))
+        ' While the timer runs, the segment since the last StartTime is added before the history
+        ' is written.
+        If Me.Timer1.Enabled Then
+            Me.TotalTimeSpan = TotalTimeSpan.Add(System.DateTime.Now.Subtract(StartTime))
+        End If
 
         If AddHistoryToContact() = True Then
             Call Me.Close()

@@ -179,6 +179,7 @@ Public Class frmRecordHistory
             Next
 
             Me.cboRegarding.Text = Me.History.Regarding
+            Me.UiChkPrivate.Checked = Me.History.IsPrivate
 
             ' The stored details may be RTF or plain text. The "{\rtf" prefix picks the editor
             ' property.
@@ -448,19 +449,28 @@ Public Class frmRecordHistory
 
             Dim Attachment As Act.Framework.SupplementalFiles.Attachment = Nothing
 
+            ' When editing and the box still shows the stored display name, the stored attachment
+            ' is kept.
             If System.IO.File.Exists(cAttachmentsText) Then
                 Attachment = HostFramework.SupplementalFileManager.CreateAttachment(Act.Framework.SupplementalFiles.AttachmentMate.ActivityHistory, cAttachmentsText, cDisplayName, False)
+            ElseIf Not Me.lAddingNew AndAlso Me.txtAttachments.Text = Me.History.AttachmentDisplayName Then
+                Attachment = Me.History.Attachment
             End If
 
+            ' The day comes from CalcboDate and the time of day from CalcboTime, e.g. 12 Jan plus
+            ' 10:00 gives 12 Jan 10:00. EndTime adds TotalTimeSpan, so 0:45 gives 10:45.
+            Dim startDate As DateTime = Me.CalcboDate.Value.Date + Me.CalcboTime.Value.TimeOfDay
+
             If Me.lAddingNew Then
-                ' Both times are DateTime.Now, so a new entry is stamped at save time with zero
-                ' length.
-                Dim newHist As Act.Framework.Histories.History = Me.HostFramework.Histories.CreateHistory(Me.cContactList, System.Guid.Empty, Me.cboResults.SelectedItem, False, DateTime.Now, DateTime.Now, cSubjectText, cDetailsText, Attachment)
+                Dim newHist As Act.Framework.Histories.History = Me.HostFramework.Histories.CreateHistory(Me.cContactList, System.Guid.Empty, Me.cboResults.SelectedItem, Me.UiChkPrivate.Checked, startDate, startDate + Me.TotalTimeSpan, cSubjectText, cDetailsText, Attachment)
+                If Not Me.cboUsers.SelectedItem Is Nothing Then
+                    newHist.ManageUserID = CType(Me.cboUsers.SelectedItem, Act.Framework.ActivityAvailUsers.AvailUser).Key
+                End If
                 newHist.Update()
                 Return True
             Else
-                ' The edit path overwrites the attachment with the value built above, which is
-                ' Nothing whenever the text box does not hold an existing file path.
+                ' A text box that holds neither an existing file path nor the stored display name
+                ' gives Nothing, which removes the attachment.
                 Me.History.Attachment = Attachment
                 Me.History.CompanyList = cCompanyList
                 Me.History.ContactList = cContactList
@@ -472,10 +482,8 @@ Public Class frmRecordHistory
                 Me.History.IsPrivate = Me.UiChkPrivate.Checked
                 Me.History.ManageUserID = CType(Me.cboUsers.SelectedItem, Act.Framework.ActivityAvailUsers.AvailUser).Key
                 Me.History.Regarding = Me.cboRegarding.Text
-                ' Only CalcboDate feeds StartTime, and CalcboTime is not read. EndTime is
-                ' StartTime plus TotalTimeSpan, e.g. 10:00 plus 0:45 gives 10:45.
-                Me.History.StartTime = Me.CalcboDate.Value
-                Me.History.EndTime = Me.CalcboDate.Value + Me.TotalTimeSpan
+                Me.History.StartTime = startDate
+                Me.History.EndTime = startDate + Me.TotalTimeSpan
                 ' A failed Update shows the SDK message and returns False, so the dialog stays
                 ' open. Other errors in Save are only logged.
                 Try
@@ -535,7 +543,9 @@ Public Class frmRecordHistory
             Else
 
                 MessageBox.Show("Not implimented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Me.History.Attachment = Attachment
+                If Not Attachment Is Nothing Then
+                    Me.History.Attachment = Attachment
+                End If
                 Me.History.Update()
             End If
 
@@ -657,16 +667,19 @@ Public Class frmRecordHistory
     Private Sub UiBtnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSettings.Click
         Dim frmRecordHistoryOptions As New frmRecordHistoryOptions(Me.HostApplication, Me.HostFramework, Me.Preferences)
         frmRecordHistoryOptions.ShowDialog(Me.HostApplication)
+        frmRecordHistoryOptions.Dispose()
         Me.SetTimerPreferences()
 
     End Sub
 
     ''' <summary>
-    ''' Time elapsed since StartTime is added before saving so that EndTime includes the current
-    ''' run.
+    ''' While the timer runs, time elapsed since StartTime is added before saving so that EndTime
+    ''' includes the current run.
     ''' </summary>
     Private Sub UibtnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UibtnOK.Click
-        Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
+        If Me.Timer1.Enabled Then
+            Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
+        End If
 
         'If the record saved successfully
         If Me.Save Then
