@@ -81,6 +81,7 @@ Public Class frmRecordHistoryExtended
         Me.cContactList = cContactList
         Me.cOpportunityList = cOpportunityList
         Me.History = History
+        StartTime = Date.Now
         Me.regarding = regarding
         cboRegarding.Text = regarding
         cboRegarding.SelectedValue = regarding
@@ -91,12 +92,13 @@ Public Class frmRecordHistoryExtended
         Else
         End If
         ' The handler is attached before the saved default is applied, so a selection change
-        ' caused by the default or by the fallback index 0 sets TotalTimeSpan through it.
+        ' caused by the default or by the fallback index 0 sets TotalTimeSpan through it. An
+        ' existing history keeps its stored duration.
         AddHandler cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
         Try
             ' AutoRunTimer.Default holds a duration text such as "15 Minutes". On any exception
             ' the first preset is selected instead.
-            If Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
+            If Me.History Is Nothing AndAlso Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -150,7 +152,7 @@ Public Class frmRecordHistoryExtended
         ' it is now attached twice. FormClosing removes it twice to match.
         AddHandler cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
         Try
-            If Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
+            If Me.History Is Nothing AndAlso Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -168,6 +170,7 @@ Public Class frmRecordHistoryExtended
         Me.Preferences = Preferences
         Me.HistoryType = HistoryType
         Me.History = History
+        StartTime = Date.Now
 
 
         If Not Me.History Is Nothing Then
@@ -180,7 +183,7 @@ Public Class frmRecordHistoryExtended
 
         AddHandler cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
         Try
-            If Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
+            If Me.History Is Nothing AndAlso Me.Preferences.GetValue("AutoRunTimer.Default") <> String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -247,6 +250,7 @@ Public Class frmRecordHistoryExtended
             Next
 
             cboRegarding.Text = History.Regarding
+            If String.IsNullOrEmpty(regarding) Then regarding = History.Regarding
             ' A value starting with "<" is converted through RTF.ConvertMEMOtoASC before loading,
             ' and RTF is loaded as is.
             If History.Details.StartsWith("{\rtf") Then
@@ -254,7 +258,7 @@ Public Class frmRecordHistoryExtended
             ElseIf History.Details.StartsWith("<") Then
                 RichTextBox1.Rtf = RTF.ConvertMEMOtoASC(History.Details, New System.Windows.Forms.RichTextBox)
             Else
-                RichTextBox1.Rtf = History.Details
+                RichTextBox1.Text = History.Details
             End If
         Catch ex As Exception
             LogError.Write(ex, "PopulateHistory")
@@ -353,10 +357,12 @@ Public Class frmRecordHistoryExtended
             cboRegarding.DataSource = HostFramework.Activities.GetRegardingPicklist(CType(cboTypes.SelectedItem.Value, Act.Framework.Activities.ActivityType)).Items
             cboRegarding.Text = regarding
 
-            ' This runs after PopulateHistory, so an edited history is also set to the current
+            ' This runs after PopulateHistory, so only a new history is set to the current
             ' date and time here.
-            CalcboDate.Value = Date.Now.Date
-            CalcboTime.Value = Date.Now()
+            If History Is Nothing Then
+                CalcboDate.Value = Date.Now.Date
+                CalcboTime.Value = Date.Now()
+            End If
 
             cboUsers.DataSource = HostFramework.Activities.GetAvailUsers()
             For Each cbouser As Janus.Windows.EditControls.UIComboBoxItem In cboUsers.Items
@@ -697,6 +703,7 @@ Public Class frmRecordHistoryExtended
         Try
             Dim x As New frmHistoryTimerSettings(HostApplication, HostFramework, Preferences)
             x.ShowDialog(Me)
+            x.Dispose()
             SetTimerPreferences()
             cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Preferences.GetValue("AutoRunTimer.Default"), Preferences.GetValue("AutoRunTimer.Default"))
             UpdateDurationText()
@@ -706,7 +713,9 @@ Public Class frmRecordHistoryExtended
     End Sub
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-        TotalTimeSpan = TotalTimeSpan.Add(DateTime.Now.Subtract(StartTime))
+        If Timer1.Enabled Then
+            TotalTimeSpan = TotalTimeSpan.Add(DateTime.Now.Subtract(StartTime))
+        End If
         ' The type index is stored and the form closed only when the save succeeds; otherwise the
         ' dialog stays open.
         If AddHistoryToContact() Then
@@ -858,7 +867,7 @@ Public Class frmRecordHistoryExtended
 
     ''' <summary>
     ''' Runs on Leave. Empty text becomes "0", which gives a zero duration. Other text is read as
-    ''' whole minutes.
+    ''' whole minutes, and any number before an "h" is read as hours.
     ''' </summary>
     Private Sub cboDuration_KeyUp(sender As Object, e As EventArgs) Handles cboDuration.Leave
 
@@ -866,7 +875,15 @@ Public Class frmRecordHistoryExtended
             If cboDuration.Text = "" Then
                 cboDuration.Text = "0"
             End If
-            Dim nDuration As Decimal = Convert.ToDecimal(Gallanex.Common.Utilities.Strings.StripNonNumeric(cboDuration.Text))
+            Dim sMinutes As String = cboDuration.Text
+            Dim nHours As Decimal = 0
+            Dim nHourPos As Integer = sMinutes.IndexOf("h", StringComparison.OrdinalIgnoreCase)
+            If nHourPos >= 0 Then
+                nHours = Convert.ToDecimal(Gallanex.Common.Utilities.Strings.StripNonNumeric(sMinutes.Substring(0, nHourPos)))
+                sMinutes = Gallanex.Common.Utilities.Strings.StripNonNumeric(sMinutes.Substring(nHourPos))
+                If sMinutes = "" Then sMinutes = "0"
+            End If
+            Dim nDuration As Decimal = Convert.ToDecimal(Gallanex.Common.Utilities.Strings.StripNonNumeric(sMinutes)) + nHours * 60
             TotalTimeSpan = New TimeSpan(0, CInt(nDuration), 0)
             RunningTotalSpan = TotalTimeSpan
 
