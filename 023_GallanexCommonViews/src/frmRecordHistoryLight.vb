@@ -65,6 +65,7 @@ Public Class frmRecordHistoryLight
         If Not Me.History Is Nothing Then
             lAddingNew = False
             PopulateHistory()
+            StartTime = Date.Now
             Timer1_Tick(Nothing, Nothing)
         Else
         End If
@@ -77,7 +78,7 @@ Public Class frmRecordHistoryLight
         ' The stored default is passed as both text and value of a new item. If anything throws,
         ' the first preset is chosen instead, which gives 5 minutes once the handler is attached.
         Try
-            If Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
+            If Me.History Is Nothing AndAlso Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -126,7 +127,7 @@ Public Class frmRecordHistoryLight
         AddHandler cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
 
         Try
-            If Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
+            If Me.History Is Nothing AndAlso Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -152,6 +153,7 @@ Public Class frmRecordHistoryLight
         If Not Me.History Is Nothing Then
             lAddingNew = False
             PopulateHistory()
+            StartTime = Date.Now
             Timer1_Tick(Nothing, Nothing)
         Else
         End If
@@ -159,7 +161,7 @@ Public Class frmRecordHistoryLight
         AddHandler cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
 
         Try
-            If Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
+            If Me.History Is Nothing AndAlso Not Me.Preferences.GetValue("AutoRunTimer.Default") = String.Empty Then
                 cboDuration.SelectedItem = New Janus.Windows.EditControls.UIComboBoxItem(Me.Preferences.GetValue("AutoRunTimer.Default"), Me.Preferences.GetValue("AutoRunTimer.Default"))
                 UpdateDurationText()
             End If
@@ -335,12 +337,14 @@ Public Class frmRecordHistoryLight
             End If
 
             cboRegarding.DataSource = HostFramework.Activities.GetRegardingPicklist(cboTypes.SelectedItem.Value).Items
-            cboRegarding.Text = regarding
+            cboRegarding.Text = If(History Is Nothing OrElse Not String.IsNullOrEmpty(regarding), regarding, History.Regarding)
 
-            ' Load runs after the constructor, so these overwrite any date and time set from an
-            ' existing history.
-            CalcboDate.Value = Now.Date
-            CalcboTime.Value = Now
+            ' Load runs after the constructor, so these are set only when no existing history
+            ' has set the date and time.
+            If History Is Nothing Then
+                CalcboDate.Value = Now.Date
+                CalcboTime.Value = Now
+            End If
 
 
             ''''''''''''''''''''''''''''''''''''''''''''''
@@ -362,7 +366,7 @@ Public Class frmRecordHistoryLight
                 txtAssociated.Text = cOpportunityList(0).Name
                 cboRegarding.Text = cOpportunityList(0).Name
             End If
-            ' Elapsed time counts from when the form loads unless a preset or start resets
+            ' StartTime marks the form load unless a preset or start resets
             ' StartTime.
             StartTime = Now
 
@@ -696,6 +700,7 @@ Public Class frmRecordHistoryLight
         Try
             Dim frmdialog As New Gallanex.Common.Views.frmHistoryTimerSettings(HostApplication, HostFramework, Preferences)
             frmdialog.ShowDialog(Me)
+            frmdialog.Dispose()
 
             SetTimerPreferences()
 
@@ -710,9 +715,11 @@ Public Class frmRecordHistoryLight
     End Sub
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-        ' AddHistoryToContact reads TotalTimeSpan, so the time since StartTime must be added
-        ' before it is called.
-        TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+        ' AddHistoryToContact reads TotalTimeSpan, so a running timer's time since StartTime must
+        ' be added before it is called.
+        If Timer1.Enabled Then
+            TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+        End If
 
         If AddHistoryToContact() Then
             ' The type index is stored only after a successful save. Load reads it back when no
@@ -869,7 +876,7 @@ Public Class frmRecordHistoryLight
             If cboDuration.Text = "" Then
                 cboDuration.Text = "0"
             End If
-            Dim dtime As Decimal = Utilities.Strings.StripNonNumeric(cboDuration.Text)
+            Dim dtime As Decimal = DurationTextToMinutes(cboDuration.Text)
             TotalTimeSpan = New TimeSpan(0, dtime, 0)
             RunningTotalSpan = TotalTimeSpan
 
@@ -881,6 +888,19 @@ Public Class frmRecordHistoryLight
         End Try
 
     End Sub
+
+    Private Function DurationTextToMinutes(ByVal text As String) As Decimal
+        Dim hourMatch As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(text, "(\d+)\s*h", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        If Not hourMatch.Success Then
+            Return Utilities.Strings.StripNonNumeric(text)
+        End If
+        Dim rest As String = Utilities.Strings.StripNonNumeric(text.Substring(hourMatch.Index + hourMatch.Length))
+        Dim minutes As Decimal = 0
+        If Not rest = String.Empty Then
+            minutes = rest
+        End If
+        Return CDec(hourMatch.Groups(1).Value) * 60 + minutes
+    End Function
 
 
 End Class
