@@ -190,17 +190,17 @@ Public Class frmRecordNote
                 cLocalDir = txtAttachments.Text.Substring(txtAttachments.Text.LastIndexOf("\") + 1)
             End If
 
+            ' This refusal runs before any attachment is created.
+            If lAddingNew Then
+                MessageBox.Show("Not support by the ACT! SDK at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return False
+            End If
+
             Dim cAttachment As Act.Framework.SupplementalFiles.Attachment = Nothing
             ' If the text is not an existing file, cAttachment stays Nothing and Note.Attachment
             ' is set to Nothing below.
             If IO.File.Exists(cFileName) = True Then
                 cAttachment = Me.HostFramework.SupplementalFileManager.CreateAttachment(Act.Framework.SupplementalFiles.AttachmentMate.Notes, cFileName, cLocalDir, False)
-            End If
-
-            ' This refusal runs after the attachment above has been created.
-            If lAddingNew Then
-                MessageBox.Show("Not support by the ACT! SDK at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Return False
             End If
 
             Note.Attachment = cAttachment
@@ -215,7 +215,7 @@ Public Class frmRecordNote
             Note.ManageUserID = CType(cboUsers.SelectedItem, Act.Framework.ActivityAvailUsers.AvailUser).Key
             ' The date part and the time of day are added, so a date at midnight plus 2:30 PM
             ' gives 14:30 on that date.
-            Note.DisplayDate = CalcboDate.Value + CalcboTime.Value.TimeOfDay
+            Note.DisplayDate = CalcboDate.Value.Date + CalcboTime.Value.TimeOfDay
             ' Update failures show the SDK message and keep the dialog open, while other errors
             ' are only logged.
             Try
@@ -264,6 +264,7 @@ Public Class frmRecordNote
                 ' On cancel the previous list is kept, but the text below is rebuilt either way.
                 cContactList = tContactPickerDialog.SelectedContacts
             End If
+            tContactPickerDialog.Dispose()
             txtAttachedTo.Text = AttachedToText(cContactList)
 
         Catch ex As Exception
@@ -283,6 +284,7 @@ Public Class frmRecordNote
         If cOFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             txtAttachments.Text = cOFD.FileName
         End If
+        cOFD.Dispose()
 
     End Sub
 

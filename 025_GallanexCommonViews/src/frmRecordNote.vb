@@ -196,16 +196,17 @@ Public Class frmRecordNote : Inherits Gallanex.Common.Classes.CustomControls.For
             ' With no backslash the name stays empty.
             If txtAttachments.Text.LastIndexOf("\") <> -1 Then strAttachmentName = txtAttachments.Text.Substring(txtAttachments.Text.LastIndexOf("\") + 1)
 
-            Dim attachNote As Act.Framework.SupplementalFiles.Attachment = Nothing
-            ' An attachment is built only when the box holds the path of an existing file.
-            ' Otherwise Nothing is assigned to the note below.
-            If System.IO.File.Exists(strAttachmentPath) Then attachNote = HostFramework.SupplementalFileManager.CreateAttachment(Act.Framework.SupplementalFiles.AttachmentMate.File, strAttachmentPath, strAttachmentName, False)
-
-            ' Returning False keeps the dialog open, because OK closes it only on success.
+            ' Returning False keeps the dialog open, because OK closes it only on success. This
+            ' refusal runs before any attachment is created.
             If lAddingNew = True Then
                 MessageBox.Show("Not support by the ACT! SDK at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             Else
+                Dim attachNote As Act.Framework.SupplementalFiles.Attachment = Nothing
+                ' An attachment is built only when the box holds the path of an existing file.
+                ' Otherwise Nothing is assigned to the note below.
+                If System.IO.File.Exists(strAttachmentPath) Then attachNote = HostFramework.SupplementalFileManager.CreateAttachment(Act.Framework.SupplementalFiles.AttachmentMate.File, strAttachmentPath, strAttachmentName, False)
+
                 Note.Attachment = attachNote
                 Note.CompanyList = cCompanyList
                 Note.ContactList = cContactList
@@ -218,7 +219,7 @@ Public Class frmRecordNote : Inherits Gallanex.Common.Classes.CustomControls.For
                 Note.ManageUserID = DirectCast(cboUsers.SelectedItem, Act.Framework.ActivityAvailUsers.AvailUser).Key
                 ' Joins the date picker's day with the time picker's time of day, e.g. 12 Jan
                 ' 00:00 plus 14:30 gives 12 Jan 14:30.
-                Note.DisplayDate = CalcboDate.Value + CalcboTime.Value.TimeOfDay
+                Note.DisplayDate = CalcboDate.Value.Date + CalcboTime.Value.TimeOfDay
                 Try
                     ' SDK errors are shown to the user rather than logged, and the dialog stays
                     ' open.
@@ -250,6 +251,7 @@ Public Class frmRecordNote : Inherits Gallanex.Common.Classes.CustomControls.For
             contactPicker.SelectedContactRequired = True
             ' The list is replaced only on OK, but the text is rebuilt either way.
             If contactPicker.ShowDialog() = Windows.Forms.DialogResult.OK Then cContactList = contactPicker.SelectedContacts
+            contactPicker.Dispose()
             txtAttachedTo.Text = AttachedToText(cContactList)
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "UiBbtnContacts_Click")
@@ -270,6 +272,7 @@ Public Class frmRecordNote : Inherits Gallanex.Common.Classes.CustomControls.For
         If dlgFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             txtAttachments.Text = dlgFileDialog.FileName
         End If
+        dlgFileDialog.Dispose()
 
     End Sub
 
