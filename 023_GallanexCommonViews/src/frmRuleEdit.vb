@@ -224,7 +224,7 @@ Public Class frmRuleEdit
       If myFrmEmailNote.Width < 30 Then myFrmEmailNote.Width = 30
       If myFrmEmailNote.Height < 60 Then myFrmEmailNote.Height = 60
       ' If the region cannot be built, the note simply keeps square corners.
-      Try : myFrmEmailNote.Region = System.Drawing.Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)) : Catch ex As Exception : End Try
+      Try : myFrmEmailNote.Region = System.Drawing.Region.FromHrgn(CreateRoundRectRgn(0, 0, myFrmEmailNote.Width, myFrmEmailNote.Height, 5, 5)) : Catch ex As Exception : End Try
       myFrmEmailNote.Refresh()
     Catch ex As Exception
     End Try
@@ -248,6 +248,7 @@ Public Class frmRuleEdit
       Me.numHeight.Value = myFrmEmailNote.Height
       Me.numWidth.Value = myFrmEmailNote.Width
     End If
+    myFrmEmailNote.Dispose()
   End Sub
   Private Sub UiColorButton_SelectedColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UiColorButton.SelectedColorChanged
     Try
@@ -335,29 +336,34 @@ Public Class frmRuleEdit
       If lstQueriesContacts.SelectedIndex > -1 Then
         Select Case cboApplyEntity.SelectedItem.ToString.ToUpper
           Case "CONTACTS"
-            Dim fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
-            Dim myCriteria() As Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim myCriteria() As Criteria
+            Using fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
+              myCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
             HostApplication.UILookupManager.ShowAdvancedQuery(myCriteria)
           Case "COMPANIES"
-            Dim fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".cry", FileMode.Open)
-            Dim myCriteria() As Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim myCriteria() As Criteria
+            Using fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".cry", FileMode.Open)
+              myCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
             HostApplication.UILookupManager.ShowAdvancedCompanyQuery(myCriteria)
           Case "GROUPS"
-            Dim fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".gry", FileMode.Open)
-            Dim myCriteria() As Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim myCriteria() As Criteria
+            Using fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".gry", FileMode.Open)
+              myCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
             HostApplication.UILookupManager.ShowAdvancedGroupQuery(myCriteria)
           Case "OPPORTUNITIES"
-            Dim fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".ory", FileMode.Open)
-            Dim myCriteria() As Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim myCriteria() As Criteria
+            Using fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".ory", FileMode.Open)
+              myCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
             HostApplication.UILookupManager.ShowAdvancedOpportunityQuery(myCriteria)
           Case Else
-            Dim fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
-            Dim myCriteria() As Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim myCriteria() As Criteria
+            Using fs As FileStream = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
+              myCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
             HostApplication.UILookupManager.ShowAdvancedQuery(myCriteria)
         End Select
       Else
