@@ -181,6 +181,15 @@ Public Class frmRulesCVP
             End If
 
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
+            If cColorRule.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Between OrElse cColorRule.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.NotBetween Then
+                TxtValue2.Visible = True
+                txtValue1.Width = 84
+                twoValues = True
+            Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+            End If
 
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
@@ -239,7 +248,7 @@ Public Class frmRulesCVP
                     radValue.Checked = True
                     txtDateTo.Text = ""
                     txtValue1.Text = CStr(cColorRule.Value1)
-                    TxtValue2.Text = CStr(cColorRule.Value1)
+                    TxtValue2.Text = CStr(cColorRule.Value2)
             End Select
 
             ' This runs after SetRuleConditionOptions so that the boolean or general layout
@@ -357,10 +366,10 @@ Public Class frmRulesCVP
                     cColor.FormatStyle.BackgroundGradientMode = cmbItemBkgStyle.SelectedItem
                     cColor.FormatStyle.Appearance = cmbAppearence.SelectedItem
                     ' Contains with a blank Value1 is saved as IsNull instead.
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
                         cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.IsNull
                     End If
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
                         MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtValue1.Focus()
                         Return False

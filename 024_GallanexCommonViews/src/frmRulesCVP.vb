@@ -221,6 +221,15 @@ Public Class frmRulesCVP
             ' cmbCondition holds boxed enum values from PopulateEnumCombo, so assigning the
             ' enum value selects the matching item by equality.
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
+            If cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween Then
+                TxtValue2.Visible = True
+                txtValue1.Width = 84
+                twoValues = True
+            Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+            End If
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
             txtValue1.Text = cColorRule.Value1
@@ -270,7 +279,7 @@ Public Class frmRulesCVP
                     radValue.Checked = True
                     txtDateTo.Text = ""
                     txtValue1.Text = cColorRule.Value1
-                    TxtValue2.Text = cColorRule.Value1
+                    TxtValue2.Text = cColorRule.Value2
             End Select
             ' Runs after SetRuleConditionOptions and overrides its enabled states. For
             ' non-Boolean rules it enables both the value and the date controls again.
@@ -380,7 +389,7 @@ Public Class frmRulesCVP
                 cColor.FormatStyle.Appearance = cmbAppearence.SelectedItem()
                 ' Contains with a blank Value1 is rejected before anything is written, and the
                 ' user is sent back to the value box.
-                If cColor.ConditionOperator = ConditionOperator.Contains And cColor.Value1.ToString.Trim() = String.Empty Then
+                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim() = String.Empty Then
                     MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     txtValue1.Focus()
                     Return False

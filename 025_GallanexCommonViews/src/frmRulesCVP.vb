@@ -192,6 +192,15 @@ Public Class frmRulesCVP
 
 
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
+            If cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween Then
+                TxtValue2.Visible = True
+                txtValue1.Width = 84
+                twoValues = True
+            Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+            End If
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
 
@@ -365,7 +374,7 @@ Public Class frmRulesCVP
                 ' This check runs after the fields above have been copied into cColor. A rejected
                 ' rule therefore still holds the edited values in memory, and only the file write
                 ' is skipped.
-                If cColor.ConditionOperator = ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
                     MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     txtValue1.Focus()
                     Return False
@@ -959,8 +968,8 @@ Public Class frmRulesCVP
     End Sub
 
     ''' <summary>
-    ''' twoValues and the visibility of TxtValue2 change only here. LoadColorRule sets cmbCondition
-    ''' with this handler detached.
+    ''' twoValues and the visibility of TxtValue2 change here and in LoadColorRule, which sets
+    ''' cmbCondition with this handler detached.
     ''' </summary>
     Private Sub cmbCondition_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
