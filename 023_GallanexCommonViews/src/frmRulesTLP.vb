@@ -786,8 +786,12 @@ Public Class frmRulesTLP
         uiBtnSave.Enabled = False
     End Sub
     Private Sub uiBtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClose.Click
-        ' Closing always writes the file, whether or not anything changed.
-        GetConditionValues()
+        ' Closing always writes the file, whether or not anything changed. A value that fails
+        ' validation keeps the dialog open; the button's own Cancel result would close it.
+        If Not GetConditionValues() Then
+            Me.DialogResult = DialogResult.None
+            Return
+        End If
         SaveFilterConditions()
         Me.Close()
     End Sub

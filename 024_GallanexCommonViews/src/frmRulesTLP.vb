@@ -718,8 +718,12 @@ Public Class frmRulesTLP
     End Sub
 
     Private Sub uiBtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClose.Click
-        ' Close always saves, even when nothing changed. The button's dialog result is Cancel.
-        GetConditionValues()
+        ' Close always saves, even when nothing changed. The button's dialog result is Cancel, so a
+        ' value that fails validation resets it to keep the dialog open.
+        If Not GetConditionValues() Then
+            Me.DialogResult = DialogResult.None
+            Return
+        End If
         SaveFilterConditions()
         Me.Close()
     End Sub

@@ -741,8 +741,12 @@ Public Class frmRulesTLP
         uiBtnSave.Enabled = False
     End Sub
     Private Sub uiBtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClose.Click
-        ' Flushes the controls before saving.
-        GetConditionValues()
+        ' Flushes the controls before saving. A value that fails validation keeps the dialog open;
+        ' the button's own Cancel result would close it.
+        If Not GetConditionValues() Then
+            Me.DialogResult = DialogResult.None
+            Return
+        End If
         SaveFilterConditions()
         Me.Close()
     End Sub
