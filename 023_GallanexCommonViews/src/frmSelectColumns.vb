@@ -195,7 +195,7 @@ Public Class frmSelectColumns
         Me.FillVisibleList()
 
         Me.AddAvailableField(col, True)
-        lbAvail.SelectedIndex = lbAvail.Items.Count - 1
+        lbAvail.SelectedIndex = mAvailableFields.IndexOf(col)
         If remIndex < lbVisible.Items.Count Then
             lbVisible.SelectedIndex = remIndex
         Else

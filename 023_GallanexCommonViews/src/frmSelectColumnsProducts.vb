@@ -307,7 +307,7 @@ Public Class frmSelectColumnsProducts : Inherits Gallanex.Common.Classes.CustomC
 
         FillVisibleList()
         AddAvailableField(column, True)
-        lbAvail.SelectedIndex = (lbAvail.Items.Count - 1)
+        lbAvail.SelectedIndex = mAvailableFields.IndexOf(column)
         If i < lbVisible.Items.Count Then
             lbVisible.SelectedIndex = i
         Else

@@ -299,7 +299,7 @@ Public Class frmSelectColumnsProducts
             Me.FillVisibleList()
 
             Me.AddAvailableField(Field, True)
-            Me.lbAvail.SelectedIndex = Me.lbAvail.Items.Count - 1
+            Me.lbAvail.SelectedIndex = Me.mAvailableFields.IndexOf(Field)
 
             If iIndex < Me.lbVisible.Items.Count Then
                 Me.lbVisible.SelectedIndex = iIndex

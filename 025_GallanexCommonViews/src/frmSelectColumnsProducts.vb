@@ -310,7 +310,7 @@ Public Class frmSelectColumnsProducts
 
             Me.AddAvailableField(field, True)
 
-            Me.lbAvail.SelectedIndex = Me.lbAvail.Items.Count - 1
+            Me.lbAvail.SelectedIndex = Me.mAvailableFields.IndexOf(field)
 
             If idx < Me.lbVisible.Items.Count Then
                 Me.lbVisible.SelectedIndex = idx
