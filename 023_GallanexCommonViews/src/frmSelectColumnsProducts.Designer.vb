@@ -182,7 +182,7 @@ Partial Class frmSelectColumnsProducts
         'chkMultiLine
         '
         Me.chkMultiLine.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.chkMultiLine.Location = New System.Drawing.Point(1, 4)
+        Me.chkMultiLine.Location = New System.Drawing.Point(137, 288)
         Me.chkMultiLine.Name = "chkMultiLine"
         Me.chkMultiLine.Properties.Caption = "Allow Mulit-Line Descriptions"
         Me.chkMultiLine.Size = New System.Drawing.Size(200, 19)

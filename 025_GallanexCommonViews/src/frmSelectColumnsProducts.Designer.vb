@@ -176,6 +176,7 @@ Partial Class frmSelectColumnsProducts
         'chkMultiLine
         '
         Me.chkMultiLine.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.chkMultiLine.Location = New System.Drawing.Point(8, 298)
         Me.chkMultiLine.Name = "chkMultiLine"
         Me.chkMultiLine.Size = New System.Drawing.Size(200, 24)
         Me.chkMultiLine.TabIndex = 35
