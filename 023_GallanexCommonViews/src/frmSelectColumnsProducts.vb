@@ -391,9 +391,10 @@ Public Class frmSelectColumnsProducts : Inherits Gallanex.Common.Classes.CustomC
         ' The ArrayList holds Object, so the item has to be cast back to a column.
         Dim column As Janus.Windows.GridEX.GridEXColumn = DirectCast(mVisibleFields(i), Janus.Windows.GridEX.GridEXColumn)
 
-        Dim formatform As New Gallanex.Common.GridEx.frmSelectColumnDetails(column)
-        ' The format dialog receives the column itself, so its edits apply straight to the grid.
-        formatform.ShowDialog()
+        Using formatform As New Gallanex.Common.GridEx.frmSelectColumnDetails(column)
+            ' The format dialog receives the column itself, so its edits apply straight to the grid.
+            formatform.ShowDialog()
+        End Using
 
     End Sub
 

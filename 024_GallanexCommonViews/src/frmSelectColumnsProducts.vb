@@ -391,9 +391,10 @@ Public Class frmSelectColumnsProducts
             ' The details form edits this GridEXColumn directly, so its changes reach the grid
             ' without waiting for OK.
             col = CType(Me.mVisibleFields(iIndex), Janus.Windows.GridEX.GridEXColumn)
-            Dim VarForm As New Gallanex.Common.GridEx.frmSelectColumnDetails()
-            VarForm.SetPropertyGrid(col)
-            VarForm.ShowDialog()
+            Using VarForm As New Gallanex.Common.GridEx.frmSelectColumnDetails()
+                VarForm.SetPropertyGrid(col)
+                VarForm.ShowDialog()
+            End Using
         End If
     End Sub
 

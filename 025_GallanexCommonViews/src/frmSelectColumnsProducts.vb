@@ -420,9 +420,10 @@ Public Class frmSelectColumnsProducts
             field = CType(Me.mVisibleFields(idx), GridEXColumn)
 
             ' The details dialog edits the column object directly.
-            Dim form As New GridEx.frmSelectColumnDetails(field)
+            Using form As New GridEx.frmSelectColumnDetails(field)
 
             form.ShowDialog()
+            End Using
 
         End If
 
