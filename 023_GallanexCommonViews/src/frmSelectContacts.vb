@@ -226,7 +226,9 @@ Public Class frmSelectContacts
                                 ' Company name and full name are skipped. For Users they were
                                 ' already added at load.
                                 If N.Name <> "TBL_CONTACT.COMPANYNAME" And N.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    Me._Users.FieldDescriptors.Add(N)
+                                    If Not HasFieldDescriptor(Me._Users, N.Name) Then
+                                        Me._Users.FieldDescriptors.Add(N)
+                                    End If
                                 End If
                                 i = i + 1
                             End While
@@ -237,7 +239,9 @@ Public Class frmSelectContacts
                             While i < MyFieldDescriptors.Length
                                 Dim N As ContactFieldDescriptor = MyFieldDescriptors(i)
                                 If N.Name <> "TBL_CONTACT.COMPANYNAME" And N.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    Me._Contacts.FieldDescriptors.Add(N)
+                                    If Not HasFieldDescriptor(Me._Contacts, N.Name) Then
+                                        Me._Contacts.FieldDescriptors.Add(N)
+                                    End If
                                 End If
                                 i = i + 1
                             End While
@@ -318,6 +322,13 @@ Public Class frmSelectContacts
             Gallanex.Common.Utilities.LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
+
+    Private Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+        For Each D As DBFieldDescriptor In List.FieldDescriptors
+            If D.Name = Name Then Return True
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' A double-click on the available grid does the same as the "&gt;" button.

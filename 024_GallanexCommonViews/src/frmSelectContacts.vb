@@ -225,7 +225,7 @@ Public Class frmSelectContacts
     Private Sub RefreshUI()
         Try
             ' When checked, every contact field is added except name and company, which Load
-            ' already added. Each check adds them again.
+            ' already added. A field the list already holds is not added again.
             If Me.uichkAllFields.Checked Then
                 If Not Me.HostFramework Is Nothing Then
                     Select Case SelectedEntityType
@@ -236,7 +236,9 @@ Public Class frmSelectContacts
                             For i As Integer = 0 To _FieldDescriptors.Length - 1
                                 Dim _fieldDescriptor As ContactFieldDescriptor = _FieldDescriptors(i)
                                 If _fieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And _fieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    Me._Users.FieldDescriptors.Add(_fieldDescriptor)
+                                    If Not HasFieldDescriptor(Me._Users, _fieldDescriptor.Name) Then
+                                        Me._Users.FieldDescriptors.Add(_fieldDescriptor)
+                                    End If
                                 End If
                             Next
                         Case EntityType.Contacts
@@ -244,7 +246,9 @@ Public Class frmSelectContacts
                             For i As Integer = 0 To _FieldDescriptors.Length - 1
                                 Dim _fieldDescriptor As ContactFieldDescriptor = _FieldDescriptors(i)
                                 If _fieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And _fieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    Me._Contacts.FieldDescriptors.Add(_fieldDescriptor)
+                                    If Not HasFieldDescriptor(Me._Contacts, _fieldDescriptor.Name) Then
+                                        Me._Contacts.FieldDescriptors.Add(_fieldDescriptor)
+                                    End If
                                 End If
                             Next
                     End Select
@@ -329,6 +333,13 @@ Public Class frmSelectContacts
             LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
+
+    Private Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+        For Each D As DBFieldDescriptor In List.FieldDescriptors
+            If D.Name = Name Then Return True
+        Next
+        Return False
+    End Function
 #End Region
 
 #Region "Grid Events"

@@ -214,13 +214,17 @@ Public Class frmSelectContacts : Inherits FormGallanex
                                 ' Company and full name are skipped because load has already added
                                 ' them.
                                 If fieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And fieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    _Users.FieldDescriptors.Add(fieldDescriptor)
+                                    If Not HasFieldDescriptor(_Users, fieldDescriptor.Name) Then
+                                        _Users.FieldDescriptors.Add(fieldDescriptor)
+                                    End If
                                 End If
                             Next
                         Case EntityType.Contacts
                             For Each fieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors()
                                 If fieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And fieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" Then
-                                    _Contacts.FieldDescriptors.Add(fieldDescriptor)
+                                    If Not HasFieldDescriptor(_Contacts, fieldDescriptor.Name) Then
+                                        _Contacts.FieldDescriptors.Add(fieldDescriptor)
+                                    End If
                                 End If
                             Next
                     End Select
@@ -298,6 +302,13 @@ Public Class frmSelectContacts : Inherits FormGallanex
             Gallanex.Common.Utilities.LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
+
+    Private Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
+            If D.Name = Name Then Return True
+        Next
+        Return False
+    End Function
 
 
     ''' <summary>
