@@ -395,7 +395,8 @@ Public Class frmSelectGroupCompany
             End If
 
             ' Users and groups are recomputed from the tags on the available list each time.
-            ' Companies bind whatever SelectedCompanies currently holds.
+            ' Companies are recomputed from tags when loaded through the framework; in SQL mode
+            ' they bind whatever SelectedCompanies currently holds.
             Select Case SelectedEntityType
                 Case EntityType.Users
                     SelectedUsers = HostFramework.Contacts.GetTaggedContacts(New Act.Shared.Collections.SortCriteria() {New Act.Shared.Collections.SortCriteria(HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.FULLNAME", True), System.ComponentModel.ListSortDirection.Ascending)}, _Users)
@@ -408,8 +409,11 @@ Public Class frmSelectGroupCompany
                     SelectedGroups.FieldDescriptors.Add(HostFramework.Groups.GetMutableEntityFieldDescriptor("TBL_GROUP.NAME", True))
                     GridEX_Selected.DataSource = SelectedGroups
                 Case EntityType.Companies
-                    ' SelectedCompanies is Nothing until the first company is added, and the grid
-                    ' is then bound to Nothing.
+                    If UseSQL = False Then
+                        SelectedCompanies = HostFramework.Companies.GetTaggedCompanies(New Act.Shared.Collections.SortCriteria() {New Act.Shared.Collections.SortCriteria(HostFramework.Companies.GetMutableEntityFieldDescriptor("TBL_COMPANY.NAME", True), System.ComponentModel.ListSortDirection.Ascending)}, _Companies)
+                    End If
+                    ' In SQL mode SelectedCompanies is Nothing until the first company is added,
+                    ' and the grid is then bound to Nothing.
                     If Not SelectedCompanies Is Nothing Then
                         SelectedCompanies.FieldDescriptors.Add(HostFramework.Companies.GetMutableEntityFieldDescriptor("TBL_COMPANY.NAME", True))
                     End If
