@@ -316,51 +316,52 @@ Public Class frmSetProducts
     Private Sub OpenSetBuilder()
 
         Try
-            Dim SetBuilder As frmSetBuilder = New frmSetBuilder
-            SetBuilder.SetTextName = PreferencesEntity.GetValue("Products.SetName.Set" + CurrentSetNumber.ToString)
+            Using SetBuilder As frmSetBuilder = New frmSetBuilder
+                SetBuilder.SetTextName = PreferencesEntity.GetValue("Products.SetName.Set" + CurrentSetNumber.ToString)
 
-            ' Populate the set.
-            Dim dr As DataRow
-            Dim sBooleanGuids As String
-            sBooleanGuids = PreferencesEntity.GetValue("Products.Guids.Set" + CurrentSetNumber.ToString)
-            For Each dr In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
-                ' Membership is a substring test on the stored string, see IsRowSelected.
-                If Not IsRowSelected("Products.Guids.Set" + CurrentSetNumber.ToString, CType(dr("ID"), Guid)) Then
-                    SetBuilder.lbAvail.Items.Add(New ObjectNamed(dr, CStr(dr("Name"))))
-                End If
-            Next
-            ' Only the available list is sorted. The selected list keeps bundle order, which later
-            ' drives Position.
-            SetBuilder.lbAvail.Sorted = True
-            Dim nFoundInList As Integer
-            nFoundInList = 1
-
-            Dim CollectionGuids As Microsoft.VisualBasic.Collection
-
-            ' Each parsed item is a MySection whose Section holds one ID. An item that matches no
-            ' product row adds nothing.
-            CollectionGuids = Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesEntity.GetValue("Products.Guids.Set" + CurrentSetNumber.ToString), "|", """")
-            For Each oGuid As Object In CollectionGuids
+                ' Populate the set.
+                Dim dr As DataRow
+                Dim sBooleanGuids As String
+                sBooleanGuids = PreferencesEntity.GetValue("Products.Guids.Set" + CurrentSetNumber.ToString)
                 For Each dr In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
-                    ' The whole table is scanned for each entry, so the order follows the stored
-                    ' string, not the table.
-                    If dr("ID").ToString = CType(oGuid, MySection).Section Then
-                        SetBuilder.lbSelected.Items.Add(New ObjectNamed(dr, CStr(dr("Name"))))
+                    ' Membership is a substring test on the stored string, see IsRowSelected.
+                    If Not IsRowSelected("Products.Guids.Set" + CurrentSetNumber.ToString, CType(dr("ID"), Guid)) Then
+                        SetBuilder.lbAvail.Items.Add(New ObjectNamed(dr, CStr(dr("Name"))))
                     End If
                 Next
-            Next
-            SetBuilder.lbAvail.DisplayMember = "Name"
-            SetBuilder.lbSelected.DisplayMember = "Name"
+                ' Only the available list is sorted. The selected list keeps bundle order, which later
+                ' drives Position.
+                SetBuilder.lbAvail.Sorted = True
+                Dim nFoundInList As Integer
+                nFoundInList = 1
 
-            If SetBuilder.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' The name is trimmed before saving. The ID string comes from the designer as is.
-                PreferencesEntity.SetValue("Products.SetName.Set" + CurrentSetNumber.ToString, SetBuilder.SetTextName.ToString.Trim)
-                PreferencesEntity.SetValue("Products.Guids.Set" + CurrentSetNumber.ToString, SetBuilder.GetGuidString)
-                SetSetNames()
+                Dim CollectionGuids As Microsoft.VisualBasic.Collection
 
-                ' Rebinding renumbers Position so the new order and membership appear at once.
-                Me.SetGridExDataBinding()
-            End If
+                ' Each parsed item is a MySection whose Section holds one ID. An item that matches no
+                ' product row adds nothing.
+                CollectionGuids = Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesEntity.GetValue("Products.Guids.Set" + CurrentSetNumber.ToString), "|", """")
+                For Each oGuid As Object In CollectionGuids
+                    For Each dr In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
+                        ' The whole table is scanned for each entry, so the order follows the stored
+                        ' string, not the table.
+                        If dr("ID").ToString = CType(oGuid, MySection).Section Then
+                            SetBuilder.lbSelected.Items.Add(New ObjectNamed(dr, CStr(dr("Name"))))
+                        End If
+                    Next
+                Next
+                SetBuilder.lbAvail.DisplayMember = "Name"
+                SetBuilder.lbSelected.DisplayMember = "Name"
+
+                If SetBuilder.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    ' The name is trimmed before saving. The ID string comes from the designer as is.
+                    PreferencesEntity.SetValue("Products.SetName.Set" + CurrentSetNumber.ToString, SetBuilder.SetTextName.ToString.Trim)
+                    PreferencesEntity.SetValue("Products.Guids.Set" + CurrentSetNumber.ToString, SetBuilder.GetGuidString)
+                    SetSetNames()
+
+                    ' Rebinding renumbers Position so the new order and membership appear at once.
+                    Me.SetGridExDataBinding()
+                End If
+            End Using
         Catch ex As Exception
              Gallanex.Common.Utilities.LogError.Write(ex, "OpenSetBuilder")
         End Try
@@ -424,7 +425,7 @@ Public Class frmSetProducts
             End If
             ' Look at preferences: If Products.SelectedSet is ZERO, then just simply assign the entire master set.
             ' else, look at the guids that composes the set, and order them as per the specified order in this.usrViewOpportunitix.Datatable.
-            If Me.CurrentSetNumber = 0 Then
+            If Me.CurrentSetNumber = 0 OrElse UsrViewOpportunityList Is Nothing Then
                 ' Set mode leaves an "Position is not null" filter on the root table. It must be
                 ' dropped here or only the last bundle's rows would stay visible.
                 If Not Me.GridEXSingle.RootTable.FilterCondition Is Nothing Then
@@ -844,16 +845,17 @@ Public Class frmSetProducts
     ''' </summary>
     Private Sub UiButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnColumns.Click
         Try
-            Dim frm As Gallanex.Common.Views.frmSelectColumnsProducts = New Gallanex.Common.Views.frmSelectColumnsProducts(HostApplication, HostFramework, PreferencesEntity)
-            Dim dr As DialogResult = frm.ShowDialog(GridEXSingle)
-            If dr = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            Else
-                Dim sGridExLayoutFileName As String = PreferencesEntity.PreferenceFolderShared + "\" + "ProductMaster.Layout"
-                Dim sGridExFactoryFileName As String = PreferencesEntity.PreferenceFolderShared + "\" + "ProductMaster.Factory"
+            Using frm As Gallanex.Common.Views.frmSelectColumnsProducts = New Gallanex.Common.Views.frmSelectColumnsProducts(HostApplication, HostFramework, PreferencesEntity)
+                Dim dr As DialogResult = frm.ShowDialog(GridEXSingle)
+                If dr = Windows.Forms.DialogResult.Cancel Then
+                    Exit Sub
+                Else
+                    Dim sGridExLayoutFileName As String = PreferencesEntity.PreferenceFolderShared + "\" + "ProductMaster.Layout"
+                    Dim sGridExFactoryFileName As String = PreferencesEntity.PreferenceFolderShared + "\" + "ProductMaster.Factory"
 
-                Gallanex.Common.GridEx.GridExFunctions.GridExSaveLayouts(sGridExLayoutFileName, GridEXSingle, Me.ApplicationMode)
-            End If
+                    Gallanex.Common.GridEx.GridExFunctions.GridExSaveLayouts(sGridExLayoutFileName, GridEXSingle, Me.ApplicationMode)
+                End If
+            End Using
 
             GridEXSingle.Refetch()
         Catch ex As Exception

@@ -264,44 +264,45 @@ Public Class frmSetProducts
     ''' preferences untouched.
     ''' </summary>
     Private Sub OpenSetBuilder()
-        Dim frmB As New frmSetBuilder
-        Dim strGuids As String
-        Dim nDefaultPos As Integer
-        Dim colDefault As Collection
-        '
-        ' Fill the Available List
-        frmB.txtSetName.Text = PreferencesOLP.GetValue("Products.SetName.Set" & CurrentSetNumber.ToString)
-        strGuids = PreferencesOLP.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString)
-        '
-        For Each dr As DataRow In UsrViewOpportunityList.oDSProducts.Tables("Products").Rows
-            If Not IsRowSelected("Products.Guids.Set" & CurrentSetNumber.ToString, dr.Item("ID")) Then
-                frmB.lbAvail.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr, dr.Item("Name")))
-            End If
-        Next
-        frmB.lbAvail.Sorted = True
-        '
-        ' populate the selection list
-        nDefaultPos = 1
-        ' An empty section, such as the one after the trailing "|", matches no product ID and adds
-        ' nothing.
-        colDefault = Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesOLP.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString), "|", """")
-        For Each strGuid As Gallanex.Common.Utilities.MySection In colDefault
+        Using frmB As New frmSetBuilder
+            Dim strGuids As String
+            Dim nDefaultPos As Integer
+            Dim colDefault As Collection
+            '
+            ' Fill the Available List
+            frmB.txtSetName.Text = PreferencesOLP.GetValue("Products.SetName.Set" & CurrentSetNumber.ToString)
+            strGuids = PreferencesOLP.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString)
+            '
             For Each dr As DataRow In UsrViewOpportunityList.oDSProducts.Tables("Products").Rows
-                If dr.Item("ID").ToString = strGuid.Section Then
-                    frmB.lbSelected.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr, dr.Item("Name")))
+                If Not IsRowSelected("Products.Guids.Set" & CurrentSetNumber.ToString, dr.Item("ID")) Then
+                    frmB.lbAvail.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr, dr.Item("Name")))
                 End If
             Next
-        Next
-        '
-        frmB.lbAvail.DisplayMember = "Name"
-        frmB.lbSelected.DisplayMember = "Name"
-        '
-        If frmB.ShowDialog = Windows.Forms.DialogResult.OK Then
-            PreferencesOLP.SetValue("Products.SetName.Set" & CurrentSetNumber.ToString, frmB.txtSetName.Text.ToString.Trim)
-            PreferencesOLP.SetValue("Products.Guids.Set" & CurrentSetNumber.ToString, frmB.GetGuidString)
-            SetSetNames()
-            SetGridExDataBinding()
-        End If
+            frmB.lbAvail.Sorted = True
+            '
+            ' populate the selection list
+            nDefaultPos = 1
+            ' An empty section, such as the one after the trailing "|", matches no product ID and adds
+            ' nothing.
+            colDefault = Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesOLP.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString), "|", """")
+            For Each strGuid As Gallanex.Common.Utilities.MySection In colDefault
+                For Each dr As DataRow In UsrViewOpportunityList.oDSProducts.Tables("Products").Rows
+                    If dr.Item("ID").ToString = strGuid.Section Then
+                        frmB.lbSelected.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr, dr.Item("Name")))
+                    End If
+                Next
+            Next
+            '
+            frmB.lbAvail.DisplayMember = "Name"
+            frmB.lbSelected.DisplayMember = "Name"
+            '
+            If frmB.ShowDialog = Windows.Forms.DialogResult.OK Then
+                PreferencesOLP.SetValue("Products.SetName.Set" & CurrentSetNumber.ToString, frmB.txtSetName.Text.ToString.Trim)
+                PreferencesOLP.SetValue("Products.Guids.Set" & CurrentSetNumber.ToString, frmB.GetGuidString)
+                SetSetNames()
+                SetGridExDataBinding()
+            End If
+        End Using
     End Sub
 #End Region
 
@@ -329,11 +330,12 @@ Public Class frmSetProducts
 
     Private Sub mnu_Customize_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnu_Customize.Click
         Try
-            Dim frm As New frmSelectColumnsProducts(HostApplication, HostFramework, UsrViewOpportunityList, PreferencesOLP)
-            ' Any result other than Cancel saves the layout. The grid is refetched either way.
-            If frm.ShowDialog(GridEXSingle) <> Windows.Forms.DialogResult.Cancel Then
-                Gallanex.Common.GridEx.GridExFunctions.GridExSaveLayouts(PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameBaseLayoutSetProducts, GridEXSingle)
-            End If
+            Using frm As New frmSelectColumnsProducts(HostApplication, HostFramework, UsrViewOpportunityList, PreferencesOLP)
+                ' Any result other than Cancel saves the layout. The grid is refetched either way.
+                If frm.ShowDialog(GridEXSingle) <> Windows.Forms.DialogResult.Cancel Then
+                    Gallanex.Common.GridEx.GridExFunctions.GridExSaveLayouts(PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameBaseLayoutSetProducts, GridEXSingle)
+                End If
+            End Using
             GridEXSingle.Refetch()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "mnuCustomizeColumns_Click")

@@ -204,40 +204,41 @@ Public Class frmSetProducts
     ''' </summary>
     Private Sub OpenSetBuilder()
         Try
-            Dim BuilderLineItem As New frmSetBuilder
-            BuilderLineItem.SetTextName = PreferencesEntity.GetValue("Products.SetName.Set" & CurrentSetNumber.ToString)
-            Dim sGuid As String = PreferencesEntity.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString)
-            'Load available
-            For Each datarow As DataRow In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
-                If Not IsRowSelected("Products.Guids.Set" & CurrentSetNumber.ToString, datarow.Item("ID")) Then
-                    BuilderLineItem.lbAvail.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(datarow, CStr(datarow("Name"))))
-                End If
-            Next
-
-            BuilderLineItem.lbAvail.Sorted = True
-            'LineItems
-            Dim nCount As Integer = 1
-
-            ' The outer loop walks the stored GUIDs, so lbSelected keeps the bundle's saved order.
-            ' lbSelected is not sorted; only lbAvail is. A GUID with no matching master product
-            ' adds nothing.
-            For Each mySection As Gallanex.Common.Utilities.MySection In Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesEntity.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString), "|", ControlChars.Quote)
+            Using BuilderLineItem As New frmSetBuilder
+                BuilderLineItem.SetTextName = PreferencesEntity.GetValue("Products.SetName.Set" & CurrentSetNumber.ToString)
+                Dim sGuid As String = PreferencesEntity.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString)
+                'Load available
                 For Each datarow As DataRow In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
-                    If datarow.Item("ID").ToString = mySection.Section Then
-                        BuilderLineItem.lbSelected.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(datarow, CStr(datarow("Name"))))
+                    If Not IsRowSelected("Products.Guids.Set" & CurrentSetNumber.ToString, datarow.Item("ID")) Then
+                        BuilderLineItem.lbAvail.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(datarow, CStr(datarow("Name"))))
                     End If
                 Next
-            Next
-            BuilderLineItem.lbAvail.DisplayMember = "Name"
-            BuilderLineItem.lbSelected.DisplayMember = "Name"
-            ' The name is stored trimmed. The radio captions and the grid are refreshed so the new
-            ' name and contents show at once.
-            If BuilderLineItem.ShowDialog() = DialogResult.OK Then
-                Call PreferencesEntity.SetValue("Products.SetName.Set" & CurrentSetNumber.ToString, BuilderLineItem.SetTextName.ToString.Trim)
-                Call PreferencesEntity.SetValue("Products.Guids.Set" & CurrentSetNumber.ToString, BuilderLineItem.GetGuidString)
-                SetSetNames()
-                SetGridExDataBinding()
-            End If
+
+                BuilderLineItem.lbAvail.Sorted = True
+                'LineItems
+                Dim nCount As Integer = 1
+
+                ' The outer loop walks the stored GUIDs, so lbSelected keeps the bundle's saved order.
+                ' lbSelected is not sorted; only lbAvail is. A GUID with no matching master product
+                ' adds nothing.
+                For Each mySection As Gallanex.Common.Utilities.MySection In Gallanex.Common.Utilities.Strings.SplitDelimitedLine(PreferencesEntity.GetValue("Products.Guids.Set" & CurrentSetNumber.ToString), "|", ControlChars.Quote)
+                    For Each datarow As DataRow In UsrViewOpportunityList.MasterProducts.Tables("Products").Rows
+                        If datarow.Item("ID").ToString = mySection.Section Then
+                            BuilderLineItem.lbSelected.Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(datarow, CStr(datarow("Name"))))
+                        End If
+                    Next
+                Next
+                BuilderLineItem.lbAvail.DisplayMember = "Name"
+                BuilderLineItem.lbSelected.DisplayMember = "Name"
+                ' The name is stored trimmed. The radio captions and the grid are refreshed so the new
+                ' name and contents show at once.
+                If BuilderLineItem.ShowDialog() = DialogResult.OK Then
+                    Call PreferencesEntity.SetValue("Products.SetName.Set" & CurrentSetNumber.ToString, BuilderLineItem.SetTextName.ToString.Trim)
+                    Call PreferencesEntity.SetValue("Products.Guids.Set" & CurrentSetNumber.ToString, BuilderLineItem.GetGuidString)
+                    SetSetNames()
+                    SetGridExDataBinding()
+                End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenSetBuilder")
         End Try
@@ -285,7 +286,7 @@ Public Class frmSetProducts
             If HostFramework Is Nothing Then Exit Sub
             ' Set 0 means "Show all": no filter, sorted by name. Without an opportunity list, a
             ' fresh product dataset is loaded from the framework on each call.
-            If Me.CurrentSetNumber = 0 Then
+            If Me.CurrentSetNumber = 0 OrElse UsrViewOpportunityList Is Nothing Then
                 If Not GridEXSingle.RootTable.FilterCondition Is Nothing Then
                     GridEXSingle.RootTable.FilterCondition = Nothing
                 End If
@@ -604,13 +605,14 @@ Public Class frmSetProducts
     ''' </summary>
     Private Sub UiButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnColumns.Click
         Try
-            Dim custom As New frmSelectColumnsProducts(Me.HostApplication, Me.HostFramework, Me.PreferencesEntity)
-            If custom.ShowDialog(GridEXSingle) <> DialogResult.Cancel Then
-                Dim strPathGridEXLayout As String = Me.PreferencesEntity.PreferenceFolderShared & "\" & "ProductMaster.Layout"
-                Dim strPathGridEXFactory As String = Me.PreferencesEntity.PreferenceFolderShared & "\" & "ProductMaster.Factory"
-                GridExSaveLayouts(strPathGridEXLayout, GridEXSingle)
+            Using custom As New frmSelectColumnsProducts(Me.HostApplication, Me.HostFramework, Me.PreferencesEntity)
+                If custom.ShowDialog(GridEXSingle) <> DialogResult.Cancel Then
+                    Dim strPathGridEXLayout As String = Me.PreferencesEntity.PreferenceFolderShared & "\" & "ProductMaster.Layout"
+                    Dim strPathGridEXFactory As String = Me.PreferencesEntity.PreferenceFolderShared & "\" & "ProductMaster.Factory"
+                    GridExSaveLayouts(strPathGridEXLayout, GridEXSingle)
 
-            End If
+                End If
+            End Using
             GridEXSingle.Refetch()
         Catch ex As Exception
             LogError.Write(ex, "mnuCustomizeColumns_Click")
