@@ -201,6 +201,7 @@ Public Class usrChartGeneric
                 Dim CreateDefault As New ChartControl
                 Charts.AddDefaultSeries(CreateDefault, EntityName)
                 CreateDefault.SaveToFile(Me.Preferences.CurrentChartLayoutFile(HostFramework, EntityName))
+                CreateDefault.Dispose()
                 CreateDefault = Nothing
                 ChartControl1.LoadFromFile(FileName)
                 LoadDropDown()
@@ -492,6 +493,7 @@ Public Class usrChartGeneric
                 RefreshChart(Me.CurrentDateRangeStart, Me.CurrentDateRangeEnd)
                 SaveLayout(Me.Preferences.CurrentChartLayoutFile(HostFramework, EntityName))
             End If
+            NewFileName.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "ChartNew")
@@ -513,6 +515,7 @@ Public Class usrChartGeneric
                 Me.Preferences.set_CurrentChartLayoutFile(HostFramework, EntityName, Me.PreferencesEntity.PreferenceFolderSharedChartLayouts(HostFramework, EntityName) & "\" & NewFileName.txtLayoutName.Text & ".cht")
                 SaveLayout(Me.Preferences.CurrentChartLayoutFile(HostFramework, EntityName))
             End If
+            NewFileName.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "ChartSaveAs")
         End Try
@@ -571,6 +574,7 @@ Public Class usrChartGeneric
             Cursor.Current = Cursors.WaitCursor
             ' The designer works on a clone, so the live chart is untouched unless the dialog
             ' returns OK.
+            Dim DesignChart As ChartControl = CType(ChartControl1.Clone(), ChartControl)
             Dim DashoardDesigner As New frmDashboardDesigner(HostApplication,
                                                               HostFramework,
                                                               Nothing,
@@ -579,7 +583,7 @@ Public Class usrChartGeneric
                                                               String.Empty,
                                                               String.Empty,
                                                               Nothing,
-                                                              CType(ChartControl1.Clone(), ChartControl),
+                                                              DesignChart,
                                                               GallanexEnumorators.DesignModeDashboard.Chart,
                                                               ComponentStyle.Chart,
                                                               Preferences.CurrentChartLayoutFile(HostFramework, EntityName),
@@ -601,6 +605,8 @@ Public Class usrChartGeneric
                     Me.usrViewGeneric.RefreshList(False)
                 End If
             End If
+            DashoardDesigner.Dispose()
+            DesignChart.Dispose()
 
 
         Catch ex As Exception

@@ -567,6 +567,7 @@ Public Class usrChartGeneric
                 SaveLayout(Preferences.CurrentChartLayoutFile(HostFramework, EntityName))
 
             End If
+            frm.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "ChartNew")
@@ -596,6 +597,7 @@ Public Class usrChartGeneric
                 SaveLayout(Preferences.CurrentChartLayoutFile(HostFramework, EntityName))
 
             End If
+            frm.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "ChartSaveAs")
@@ -683,6 +685,7 @@ Public Class usrChartGeneric
                     usrViewGeneric.RefreshList(False)
                 End If
             End If
+            View.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "DashboardDesign")
