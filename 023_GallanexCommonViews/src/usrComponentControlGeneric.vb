@@ -35,6 +35,7 @@ Public Class usrComponentControlGeneric
     Private usrViewGeneric As usrViewGeneric
 
     Private PopulateListOnVisible As Boolean = False
+    Private PaintHandler As System.Windows.Forms.PaintEventHandler = AddressOf AddUsrViewSubEntity
     Public ReadOnly Property CurrentViewGeneric() As usrViewGeneric
         Get
             Return usrViewGeneric
@@ -165,7 +166,7 @@ Public Class usrComponentControlGeneric
 
         ' The inner view is built on Paint rather than here, so that Parent and the owning form
         ' exist when it is created.
-        AddHandler Me.Paint, AddressOf AddUsrViewSubEntity
+        AddHandler Me.Paint, PaintHandler
     End Sub
 
     Private Sub usrCustomViewControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -196,7 +197,7 @@ Public Class usrComponentControlGeneric
     Private Sub AddUsrViewSubEntity()
 
         Try
-            RemoveHandler Me.Paint, AddressOf AddUsrViewSubEntity
+            RemoveHandler Me.Paint, PaintHandler
             If Not Me.Parent Is Nothing Then
                 If Not Me.FindForm.ParentForm Is Nothing Then
                     ' Inside a parent form named DesignerShell the inner view is not built.

@@ -15,6 +15,7 @@ Partial Public Class usrComponentControlGeneric
     Public Property ShowToolbar As Boolean = False
     Public Property ShowSidePanel As Boolean = False
     Private _EntityNameParent As String = String.Empty
+    Private PaintHandlerComponent As System.Windows.Forms.PaintEventHandler = AddressOf AddUsrViewSubEntityComponent
 
     Public Property EntityNameParent() As String
         Get
@@ -48,14 +49,14 @@ Partial Public Class usrComponentControlGeneric
 
         ' The inner view is built on Paint rather than here, so that Parent and the owning form
         ' exist when it is created.
-        AddHandler Me.Paint, AddressOf AddUsrViewSubEntityComponent
+        AddHandler Me.Paint, PaintHandlerComponent
     End Sub
 
     ' 023's AddUsrViewSubEntity (025's of that name builds the view of the 12-argument constructor).
     Private Sub AddUsrViewSubEntityComponent()
 
         Try
-            RemoveHandler Me.Paint, AddressOf AddUsrViewSubEntityComponent
+            RemoveHandler Me.Paint, PaintHandlerComponent
             If Not Me.Parent Is Nothing Then
                 If Not Me.FindForm.ParentForm Is Nothing Then
                     ' Inside a parent form named DesignerShell the inner view is not built.

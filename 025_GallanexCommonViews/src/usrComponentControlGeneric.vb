@@ -20,6 +20,7 @@ Public Class usrComponentControlGeneric
 
     Private usrViewGeneric As usrViewGeneric
     Private PopulateListOnVisible As Boolean = False
+    Private PaintHandler As System.Windows.Forms.PaintEventHandler = AddressOf AddUsrViewSubEntity
 
     ''' <summary>
     ''' Returns Nothing until the first Paint has built the view, and stays Nothing if EntityName
@@ -87,7 +88,7 @@ Public Class usrComponentControlGeneric
         Me.EntityDisplayName = EntityDisplayName
         PopulateListOnVisible = lPopulateListOnVisible
         Me.HostApplicationType = HostApplicationType
-        AddHandler Paint, AddressOf AddUsrViewSubEntity
+        AddHandler Paint, PaintHandler
 
     End Sub
 
@@ -116,7 +117,7 @@ Public Class usrComponentControlGeneric
 
             ' Unhooked first so later paints never build a second view. Since this runs before
             ' anything can fail, a failed build is not retried.
-            RemoveHandler Paint, AddressOf AddUsrViewSubEntity
+            RemoveHandler Paint, PaintHandler
             Cursor.Current = Cursors.WaitCursor
             ' With no EntityName nothing is built, and because the handler is already gone,
             ' setting EntityName later will not create a view.

@@ -121,7 +121,7 @@ Public Class usrTabControlGeneric
         usrViewGeneric.Dispose()
     End Sub
 
-    Private Sub AddUsrViewSubEntity()
+    Private Sub AddUsrViewSubEntity(ByVal sender As Object, ByVal e As PaintEventArgs)
         Me.Dock = DockStyle.Fill
         pnlStartup.Visible = True
         pnlToolbar.Visible = True
