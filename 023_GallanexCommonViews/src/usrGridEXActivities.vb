@@ -465,18 +465,14 @@ Public Class usrGridEXActivities
 
         Dim AnyChanges As Boolean = False
 
-        ' The editor text is compared in the same form it was loaded in: RTF against Rtf, HTML and
-        ' span markup against their text conversion, anything else as raw text.
+        ' The editor text is compared in the same form it was loaded in: RTF against Rtf, markup
+        ' starting with "<" against its memo text conversion, anything else as raw text.
         If vResult.Details.StartsWith("{\rtf") Then
           If rtfControl.Rtf <> vResult.Details Then
             AnyChanges = True
           End If
-        ElseIf vResult.Details.StartsWith("<!DOCTYPE html") Then
-          If rtfControl.Text <> RTF.ConvertHTMLtoTXT(vResult.Details) Then
-            AnyChanges = True
-          End If
-        ElseIf vResult.Details.ToString.Contains("</span>") Then
-          If rtfControl.Text <> RTF.ConvertSpantoTXT(vResult.Details) Then
+        ElseIf vResult.Details.IndexOf("<") = 0 Then
+          If rtfControl.Text <> RTF.ConvertMEMOtoASC(vResult.Details, New System.Windows.Forms.RichTextBox) Then
             AnyChanges = True
           End If
         Else
@@ -975,6 +971,7 @@ Public Class usrGridEXActivities
               Next
 
               vCurrent.Organizer = CurrentCalendarGrantor
+              vIsSaved = True
 
             Case "TYPE"
               Dim ActivityType As Activities.ActivityType = HostFramework.Activities.GetActivityType(GridExActivities.GetRow(GridExActivities.Row).Cells(e.Column.Key).Text)
@@ -1036,15 +1033,18 @@ Public Class usrGridEXActivities
 
     Catch ex As Exception
       LogError.Write(ex, "GridExActivities_CellUpdated")
+    Finally
+      Me.UsrViewTaskList.SkipRefresh = False
     End Try
 
   End Sub
   Private Sub GridExActivities_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs)
 
     ' This is the same substring test as in CellUpdated: a key that is any part of "ACTIVITY
-    ' ISCLEARED" or "ACTIVITY ISPRIVATE" returns before SkipRefresh is touched.
+    ' ISCLEARED", or any part of "ACTIVITY ISPRIVATE" other than the whole key, returns before
+    ' SkipRefresh is touched.
     If "ACTIVITY ISCLEARED".IndexOf(e.Column.Key.ToUpper) <> -1 Then Exit Sub
-    If "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then Exit Sub
+    If e.Column.Key.ToUpper <> "ACTIVITY ISPRIVATE" AndAlso "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then Exit Sub
 
     Try
 
@@ -1107,6 +1107,8 @@ Public Class usrGridEXActivities
 
     Catch ex As Exception
       LogError.Write(ex, "GridExActivities_CellValueChanged")
+    Finally
+      Me.UsrViewTaskList.SkipRefresh = False
     End Try
 
   End Sub

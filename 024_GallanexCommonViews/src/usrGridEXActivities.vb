@@ -725,7 +725,7 @@ Public Class usrGridEXActivities
         If "ACTIVITY ISCLEARED".IndexOf(e.Column.Key.ToUpper) <> -1 Then 'This is turned off.
             Exit Sub
         ElseIf "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then
-            Exit Sub 'This is handled in the MouseDown Event
+            Exit Sub 'This is handled in the CellValueChanged Event
         End If
 
         Try
@@ -815,6 +815,7 @@ Public Class usrGridEXActivities
                         End If
                     Next
                     a.Organizer = Granter
+                    UpdateActivity = True
                 ElseIf rowFieldName = "TYPE" Then
                     ' Type and Priority are looked up by the cell's display text, not by the
                     ' value-list key.
@@ -868,6 +869,8 @@ Public Class usrGridEXActivities
 
         Catch ex As Exception
             LogError.Write(ex, "GridExActivities_CellUpdated")
+        Finally
+            Me.UsrViewTaskList.SkipRefresh = False
         End Try
     End Sub
 
@@ -875,8 +878,8 @@ Public Class usrGridEXActivities
     Private Sub GridExActivities_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs)
         If "ACTIVITY ISCLEARED".IndexOf(e.Column.Key.ToUpper) <> -1 Then
             Exit Sub
-        ElseIf "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then
-            Exit Sub 'This is handled in the MouseDown Event
+        ElseIf e.Column.Key.ToUpper <> "ACTIVITY ISPRIVATE" AndAlso "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then
+            Exit Sub
         End If
 
         Try
@@ -931,6 +934,8 @@ Public Class usrGridEXActivities
             Me.UsrViewTaskList.SkipRefresh = False
         Catch ex As Exception
             LogError.Write(ex, "GridExActivities_CellValueChanged")
+        Finally
+            Me.UsrViewTaskList.SkipRefresh = False
         End Try
     End Sub
 

@@ -640,7 +640,7 @@ Partial Public Class usrGridEXActivities
                 ' from it.
                 GridExActivities.UpdateData()
                 ' SkipRefresh stays True while the activity or contact is written, and is set back
-                ' at the end of the normal path.
+                ' when the handler ends.
                 Me.UsrViewTaskList.SkipRefresh = True
                 Dim RecordChanged As Boolean = False
 
@@ -727,6 +727,7 @@ Partial Public Class usrGridEXActivities
                                     End If
                                 Next
                                 activity.Organizer = CalendarDelegateGrantor
+                                RecordChanged = True
                             Case "TYPE"
                                 Dim NewType As ActivityType
                                 ' Type and priority are looked up by the display text picked in
@@ -788,19 +789,22 @@ Partial Public Class usrGridEXActivities
 
             Catch ex As System.Exception
                 LogError.Write(ex, "GridExActivities_CellUpdated")
+            Finally
+                Me.UsrViewTaskList.SkipRefresh = False
             End Try
         End If
 
     End Sub
 
     Private Sub GridExActivities_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs)
-        ' Same reversed containment test as in CellUpdated. Keys that match these two literals
-        ' leave before the field descriptor is looked up.
+        ' Same reversed containment test as in CellUpdated, except that the whole key "ACTIVITY
+        ' ISPRIVATE" goes on to be saved below. Keys that match leave before the field descriptor
+        ' is looked up.
         If "ACTIVITY ISCLEARED".IndexOf(e.Column.Key.ToUpper) <> -1 Then
             'Do Nothing
             Exit Sub
 
-        ElseIf "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then
+        ElseIf e.Column.Key.ToUpper <> "ACTIVITY ISPRIVATE" AndAlso "ACTIVITY ISPRIVATE".IndexOf(e.Column.Key.ToUpper) <> -1 Then
             'Do Nothing
             Exit Sub
 
@@ -851,6 +855,8 @@ Partial Public Class usrGridEXActivities
                 Me.UsrViewTaskList.SkipRefresh = False
             Catch ex As System.Exception
                 LogError.Write(ex, "GridExActivities_CellValueChanged")
+            Finally
+                Me.UsrViewTaskList.SkipRefresh = False
             End Try
         End If
 
