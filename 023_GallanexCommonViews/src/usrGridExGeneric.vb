@@ -487,6 +487,7 @@ Public Class usrGridExGeneric
                 'Find first column marked as Sorted Ascending or Descending and filter ON that which starts with the letter clicked
 
                 Dim GridAZFilter As Janus.Windows.GridEX.GridEXFilterCondition
+                Dim AZSortDescending As Boolean = False
 
                 For Each gridExColumn As Janus.Windows.GridEX.GridEXColumn In Me.usrViewGeneric.usrGridExGeneric.GridEX.RootTable.Columns
 
@@ -497,6 +498,7 @@ Public Class usrGridExGeneric
                         If gridExColumn.SortIndicator = Janus.Windows.GridEX.SortIndicator.Ascending Or gridExColumn.SortIndicator = Janus.Windows.GridEX.SortIndicator.Descending Then
 
                             GridAZFilter = New Janus.Windows.GridEX.GridEXFilterCondition(gridExColumn, Janus.Windows.GridEX.ConditionOperator.BeginsWith, CType(sender, Label).Text)
+                            AZSortDescending = (gridExColumn.SortIndicator = Janus.Windows.GridEX.SortIndicator.Descending)
                             Exit For
 
                         End If
@@ -515,7 +517,7 @@ Public Class usrGridExGeneric
 
                     'If sort order is DESCENDING then we need to start with the next Ascii letter in CAPS
 
-                    If GridEX.RootTable.SortKeys(0).Column.SortOrder = Janus.Windows.GridEX.SortOrder.Descending Then
+                    If AZSortDescending Then
 
                         ' In descending order the search steps to the previous character. For
                         ' example, a click on M with no M rows tries L, then K.
@@ -533,7 +535,7 @@ Public Class usrGridExGeneric
                     ' Reaching A with no match parks on the end of the list where A rows would
                     ' sort.
                     If found = False And CType(GridAZFilter.Value1, String) = "A" Then
-                        If GridEX.RootTable.SortKeys(0).Column.SortOrder = Janus.Windows.GridEX.SortOrder.Descending Then
+                        If AZSortDescending Then
                             GridEX.Row = GridEX.RowCount - 1
                             GridEX.EnsureVisible()
                         Else
@@ -544,7 +546,7 @@ Public Class usrGridExGeneric
 
                     ' Reaching Z with no match parks on the end where Z rows would sort.
                     If found = False And GridAZFilter.Value1 = "Z" Then
-                        If GridEX.RootTable.SortKeys(0).Column.SortOrder = Janus.Windows.GridEX.SortOrder.Descending Then
+                        If AZSortDescending Then
                             GridEX.Row = 0
                             GridEX.EnsureVisible()
                         Else
@@ -706,11 +708,18 @@ Public Class usrGridExGeneric
 
                             attempts = attempts + 1
                             If attempts = 27 Then Exit Sub
+
+                            If CType(Me.HostApplication.ApplicationState.CurrentContactList, DataList(Of IData)).SortCriteria(0).Order = ComponentModel.ListSortDirection.Descending Then
+                                newLetter = Chr(Asc(newLetter) - 1).ToString
+                            Else
+                                newLetter = Chr(Asc(newLetter) + 1).ToString
+                            End If
+                            sqlstring = "SELECT TOP 1 " & EntityName & "ID FROM " & EntityName & " WHERE ([" & EntityDisplayName & "] LIKE '" & newLetter & "%') ORDER BY [" & EntityDisplayName & "]"
                         Loop
 
 
                         If FoundKey > -1 Then
-                            GridEX.Row = FoundKey - 1
+                            GridEX.Row = FoundKey
                             ' Puts the found row at the top of the visible area.
                             GridEX.FirstRow = GridEX.Row
                             GridEX.EnsureVisible()
@@ -726,8 +735,8 @@ Public Class usrGridExGeneric
             GridEX.Focus()
 
         Catch ex As Exception
-
-
+            LogError.Write(ex, "pnl_Click")
+            Cursor.Current = Cursors.Default
         End Try
 
 

@@ -456,16 +456,16 @@ Public Class usrGridExGeneric
                     Dim fld As Act.Framework.Contacts.ContactFieldDescriptor = HostApplication.ApplicationState.CurrentContactList.SortCriteria(0).Property
 
                     Dim tmpid As Guid
-                    ' Builds a one-row query on the sort field. Closing brackets in the alias and
-                    ' single quotes in the letter are doubled so both stay literal in the SQL
-                    ' text. For an entity named contact and letter M, it reads CONTACTID from
-                    ' CONTACT where the field is LIKE 'M%'.
-                    Dim command As String = "SELECT TOP 1 " & usrViewGeneric.EntityName.ToUpper & "ID FROM " & usrViewGeneric.EntityName.ToUpper & _
-                                    " WHERE ([" & Replace(fld.Alias, "]", "]]") & "] LIKE '" & Replace(val, "'", "''") & "%') ORDER BY [" & Replace(fld.Alias, "]", "]]") & "]"
 
                     Dim loc As Integer
                     Dim count As Integer = 0
                     Do While tmpid.ToString = "00000000-0000-0000-0000-000000000000"
+                        ' Builds a one-row query on the sort field. Closing brackets in the alias and
+                        ' single quotes in the letter are doubled so both stay literal in the SQL
+                        ' text. For an entity named contact and letter M, it reads CONTACTID from
+                        ' CONTACT where the field is LIKE 'M%'.
+                        Dim command As String = "SELECT TOP 1 " & usrViewGeneric.EntityName.ToUpper & "ID FROM " & usrViewGeneric.EntityName.ToUpper & _
+                                        " WHERE ([" & Replace(fld.Alias, "]", "]]") & "] LIKE '" & Replace(val, "'", "''") & "%') ORDER BY [" & Replace(fld.Alias, "]", "]]") & "]"
                         tmpid = CType(SQL.GetHighestValue(HostFramework, command), Guid)
                         ' A position of -1 is treated as the returned record not being in the
                         ' host's current contact list, and no jump is made for it.
@@ -497,11 +497,18 @@ Public Class usrGridExGeneric
                         If count = 27 Then
                             Exit Sub
                         End If
+                        ' With no match the next pass tries the neighbouring letter in the sort
+                        ' direction, as the grid search above does.
+                        If HostApplication.ApplicationState.CurrentContactList.SortCriteria(0).Order = SortOrder.Descending Then
+                            val = Chr(Asc(val) - 1).ToString
+                        Else
+                            val = Chr(Asc(val) + 1).ToString
+                        End If
                     Loop
                     ' The grid only moves when the record was found in the current contact list.
                     If loc > -1 Then
 
-                        GridEX.Row = loc - 1
+                        GridEX.Row = loc
                         GridEX.FirstRow = GridEX.Row
                         GridEX.EnsureVisible()
 
@@ -513,7 +520,7 @@ Public Class usrGridExGeneric
             End If
             GridEX.Focus()
         Catch ex As Exception
-
+            LogError.Write(ex, "pnl_Click")
         End Try
     End Sub
 
