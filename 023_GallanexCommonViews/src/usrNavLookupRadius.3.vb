@@ -363,8 +363,8 @@ Partial Public Class usrNavLookupRadius
             ImageListTabs.Images.Add(f_Icons2)
 
             ImageListTabs.Images.SetKeyName(0, "tb_LM_Previous.png")
-            ImageListTabs.Images.SetKeyName(2, "tb_LM_Favortite.png")
-            ImageListTabs.Images.SetKeyName(1, "tb_LM_Radius.png")
+            ImageListTabs.Images.SetKeyName(1, "tb_LM_Favortite.png")
+            ImageListTabs.Images.SetKeyName(2, "tb_LM_Radius.png")
 
             ' Headers are only switched on here. Any other value leaves whatever the layout or
             ' designer set.
@@ -459,6 +459,12 @@ Partial Public Class usrNavLookupRadius
                 End If
             Catch
             End Try
+            RemoveHandler Me.HostApplication.CurrentContactChanged, AddressOf LookupManager_CurrentContactChanged
+            RemoveHandler Me.HostApplication.CurrentCompanyChanged, AddressOf LookupManager_CurrentCompanyChanged
+            RemoveHandler Me.HostApplication.CurrentGroupChanged, AddressOf LookupManager_CurrentGroupChanged
+            RemoveHandler Me.HostApplication.CurrentOpportunityChanged, AddressOf LookupManager_CurrentOpportunityChanged
+            RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf LookupManager_frmSubEntityItemEditGallanexOpen
+            RemoveHandler Me.HostApplication.AfterLogon, AddressOf LookupManager_AfterLogon
             ' Layouts are saved only when disposing is True. These are the files loaded over
             ' the base layouts when the control is next built.
             GridExSaveLayouts(Preferences.PreferenceFolder & "\PreviousLookups.Layout", GridEX_Previous, GallanexEnumorators.ApplicationMode.ACT)

@@ -66,7 +66,7 @@ Partial Public Class usrNavLookupRadius
     End Sub
 
 #End Region
-    Private Sub LookupManager_AfterLogon()
+    Private Sub LookupManager_AfterLogon(ByVal sender As Object, ByVal e As EventArgs)
         LoadPreferences()
     End Sub
     Private Sub LoadPreferences()
