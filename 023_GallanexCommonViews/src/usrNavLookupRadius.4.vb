@@ -329,9 +329,9 @@ Partial Public Class usrNavLookupRadius
 
             End Try
 
-            ' 0 is metres, 1 kilometres and 2 nautical miles; any other stored value is reset to
-            ' 0. Here the unit only sets the label suffix, and the search box below does not use
-            ' it.
+            ' 0 is miles (the settings window's first choice, shown as "m"), 1 kilometres and 2
+            ' nautical miles; any other stored value is reset to 0. The unit sets the label suffix
+            ' and the size of the search box below.
             If Preferences.GetValue("RadiusDistanceType") = "0" Then
                 CultureDistanceUnit = GallanexEnumorators.DistanceUnit.Meters
                 Me.lblSlider2.Text = uitbarNumberOfUnits.Properties.Maximum.ToString + "m"
@@ -388,17 +388,24 @@ Partial Public Class usrNavLookupRadius
 
                     Dim milesLatitude As Double = GetMilesPerDegree(Latitude)
 
-                    ' Both miles factors cancel, so the box reaches the slider value times 0.01
-                    ' degrees on each side, whatever unit is set. For example, slider 25 at
-                    ' latitude 40.0 gives North 40.25 and South 39.75.
-                    Dim North As Double = Latitude + (milesLatitude * DistanceUnit * 0.01) / milesLatitude
-                    Dim South As Double = Latitude - (milesLatitude * DistanceUnit * 0.01) / milesLatitude
+                    ' The slider value is converted from the set unit to miles, then to degrees
+                    ' on each side of the current contact.
+                    Dim RadiusMiles As Double
+                    Select Case CultureDistanceUnit
+                        Case GallanexEnumorators.DistanceUnit.Kilometers
+                            RadiusMiles = DistanceUnit / 1.609344
+                        Case GallanexEnumorators.DistanceUnit.NautMiles
+                            RadiusMiles = DistanceUnit * 1.150779
+                        Case Else
+                            RadiusMiles = DistanceUnit
+                    End Select
+                    Dim North As Double = Latitude + RadiusMiles / MilesPerDegLat
+                    Dim South As Double = Latitude - RadiusMiles / MilesPerDegLat
 
-                    ' The same cancellation applies to longitude: slider 25 at longitude -75.0
-                    ' gives East -75.25 and West -74.75. The worker receives them in the order
-                    ' South, North, East, West.
-                    Dim East As Double = Longitude - (MilesPerDegLong * DistanceUnit * 0.01) / MilesPerDegLong
-                    Dim West As Double = Longitude + (MilesPerDegLong * DistanceUnit * 0.01) / MilesPerDegLong
+                    ' Longitude uses the miles per degree at this latitude. The worker receives
+                    ' them in the order South, North, East, West.
+                    Dim East As Double = Longitude - RadiusMiles / milesLatitude
+                    Dim West As Double = Longitude + RadiusMiles / milesLatitude
 
 
                     Me.StartGeoCodeWorkerContact(South, North, East, West)

@@ -303,7 +303,7 @@ Partial Public Class usrNavLookupRadius
             Me.Cursor = Cursors.WaitCursor
 
             ' A missing or unrecognised value is written back as "0", so later reads see
-            ' meters.
+            ' miles.
             If Preferences.GetValue("RadiusDistanceType") = "0" Then
                 CultureDistanceUnit = GallanexEnumorators.DistanceUnit.Meters
                 lblSlider2.Text = "100m"
@@ -353,18 +353,18 @@ Partial Public Class usrNavLookupRadius
                         lblNumberOfUnits.Text = "Searching " & cLatitude.ToString("n6") & " / " & cLongitude.ToString("n6") & " ..."
                     End If
 
-                    Dim MilesPerDegLat As Double = GetMilesPerDegree(cLatitude)
-                    ' The miles-per-degree factor cancels out, so each side of the box is the
-                    ' slider value times 0.01 degrees. A slider of 25 at latitude 40.0 gives
-                    ' 39.75 to 40.25.
-                    Dim NorthKMRadiusLat As Double = cLatitude + ((MilesPerDegLat * lDistanceIncrement * 0.01) / MilesPerDegLat)
-                    Dim SouthKMRadiusLat As Double = cLatitude - ((MilesPerDegLat * lDistanceIncrement * 0.01) / MilesPerDegLat)
+                    Dim MilesPerDegLongHere As Double = GetMilesPerDegree(cLatitude)
+                    ' The slider value is converted from the set unit to miles ("0" is miles),
+                    ' then to degrees: the miles of a degree of latitude, and of a degree of
+                    ' longitude at this latitude.
+                    Dim RadiusMiles As Double = lDistanceIncrement
+                    If CultureDistanceUnit = GallanexEnumorators.DistanceUnit.kilometers Then RadiusMiles = lDistanceIncrement / 1.609344
+                    If CultureDistanceUnit = GallanexEnumorators.DistanceUnit.nautical_miles Then RadiusMiles = lDistanceIncrement * 1.150779
+                    Dim NorthKMRadiusLat As Double = cLatitude + RadiusMiles / MilesPerDegLat
+                    Dim SouthKMRadiusLat As Double = cLatitude - RadiusMiles / MilesPerDegLat
 
-                    ' Longitude uses the same cancelling form, so the box is as many degrees
-                    ' wide as it is tall. A slider of 25 at longitude -75.0 gives -75.25 to
-                    ' -74.75.
-                    Dim WestKMRadiusLong As Double = cLongitude - ((MilesPerDegLong * lDistanceIncrement * 0.01) / MilesPerDegLong)
-                    Dim EastKMRadiusLong As Double = cLongitude + ((MilesPerDegLong * lDistanceIncrement * 0.01) / MilesPerDegLong)
+                    Dim WestKMRadiusLong As Double = cLongitude - RadiusMiles / MilesPerDegLongHere
+                    Dim EastKMRadiusLong As Double = cLongitude + RadiusMiles / MilesPerDegLongHere
 
                     'Set up the background processor
                     Dim args As New BackgroundGeoCodeArgs

@@ -13,18 +13,29 @@ Public Class RadiusLookupTests
 
     <Fact>
     Public Sub TheRadiusAroundASamplePostalCodeListsTheContactsWithinIt()
+        ' Alex Reed (62701) is the current contact; Dana Moss (62703) is a few miles off, the others far away.
+        Assert.Equal(New String() {"Dana Moss"}, RadiusShown(String.Empty, Sub(Data)
+                                                                             End Sub, 1))
+    End Sub
+
+    ''' <summary>
+    ''' The contacts the radius panel lists around the current contact, sorted, once at least Rows are shown: the host's
+    ''' postal codes with the ExtraCodes lines (put back as they were after), the sample data as Edit leaves it.
+    ''' </summary>
+    Friend Shared Function RadiusShown(ByVal ExtraCodes As String, ByVal Edit As Action(Of XElement), ByVal Rows As Integer) As String()
         Dim Codes As String = Path.Combine("Plugins", "Gallanex Computing", "GeoCodes", "US_UnitedStateAmerica_Postcodes.csv")
         Dim Here As String = Path.GetDirectoryName(GetType(RadiusLookupTests).Assembly.Location)
         Dim Bin As String = Path.GetFullPath(Path.Combine(Here, "..", "..", "bin"))
         Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Application.StartupPath, Codes)))
-        File.Copy(Path.Combine(Bin, Codes), Path.Combine(Application.StartupPath, Codes), True)
+        File.WriteAllText(Path.Combine(Application.StartupPath, Codes), File.ReadAllText(Path.Combine(Bin, Codes)) & ExtraCodes)
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "radius-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        Dim Data As String = Path.Combine(Folder, "sample.xml")
-        File.Copy(Path.Combine(Here, "sample.xml"), Data)
+        Dim Data As XElement = XElement.Load(Path.Combine(Here, "sample.xml"))
+        Edit(Data)
+        Data.Save(Path.Combine(Folder, "sample.xml"))
         Dim App As New Act.UI.ActApplication
         App.Show()
-        App.Logon(Data, "Alex Reed", "")
+        App.Logon(Path.Combine(Folder, "sample.xml"), "Alex Reed", "")
         ' The user answers Yes to adding the geocoding fields (and OK to any other message).
         Dim Answers As New Timer With {.Interval = 150}
         AddHandler Answers.Tick, Sub()
@@ -47,7 +58,7 @@ Public Class RadiusLookupTests
                 Radius.PerformClick()
                 Dim Grid As Janus.Windows.GridEX.GridEX = CType(Panel.Controls.Find("GridEX_Radius", True)(0), Janus.Windows.GridEX.GridEX)
                 For Wait As Integer = 1 To 50
-                    If Grid.RowCount > 0 Then Exit For
+                    If Grid.RowCount >= Rows Then Exit For
                     Application.DoEvents()
                     Threading.Thread.Sleep(100)
                 Next
@@ -55,13 +66,15 @@ Public Class RadiusLookupTests
                 For Each Row As Janus.Windows.GridEX.GridEXRow In Grid.GetRows()
                     Shown.Add(CStr(Row.DataRow("Contact")))
                 Next
-                ' Alex Reed (62701) is the current contact; Dana Moss (62703) is a few miles off, the others far away.
-                Assert.Equal(New String() {"Dana Moss"}, Shown.ToArray())
+                Shown.Sort()
+                Return Shown.ToArray()
             End Using
         Finally
             Answers.Stop()
             App.Close()
+            File.Copy(Path.Combine(Bin, Codes), Path.Combine(Application.StartupPath, Codes), True)
+            Directory.Delete(Folder, True)
         End Try
-    End Sub
+    End Function
 
 End Class
