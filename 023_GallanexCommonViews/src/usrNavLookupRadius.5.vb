@@ -391,6 +391,7 @@ Partial Public Class usrNavLookupRadius
                             AskUserToRestartACT = False
                         End If
 
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
 
@@ -451,6 +452,7 @@ Partial Public Class usrNavLookupRadius
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message.ToString, "Unable to Lookup")
         End Try
 
