@@ -46,8 +46,8 @@ Partial Public Class usrNavLookupRadius
                         End If
                     Next
                     Me.oDSFavorites.Tables(0).AcceptChanges()
-                    Me.GridEX_Previous.Refetch()
-                    Me.GridEX_Previous.Refresh()
+                    Me.GridEX_Favorites.Refetch()
+                    Me.GridEX_Favorites.Refresh()
                     Me.oDSFavorites.WriteXml(xmlFileNameFavoriteLookups, XmlWriteMode.WriteSchema)
             End Select
             ' Preferences are reloaded after every removal, for both panels.
