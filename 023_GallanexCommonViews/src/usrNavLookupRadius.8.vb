@@ -73,7 +73,7 @@ Partial Public Class usrNavLookupRadius
                 ' "Sales.Custom.Projects.NavTrackField". The track field supplies FullName for
                 ' new rows.
                 Dim trackFieldName As String = Preferences.GetValue(HostFramework.CurrentDatabase & ".Custom." & entityName & ".NavTrackField")
-                If trackFieldName IsNot String.Empty Then
+                If Not String.IsNullOrEmpty(trackFieldName) Then
                     trackField = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString(trackFieldName, CType(sender, frmSubEntityItemEditGallanex).GetEntityManager())
                     Dim isNewLookup As Boolean = True
                     ' A refreshed row gets AcceptChanges and does not call SaveLookupXML. Only
@@ -314,7 +314,7 @@ Partial Public Class usrNavLookupRadius
                     newRow("CompanyName") = HostApplication.ApplicationState.CurrentOpportunity.ContactNames
                     ' For opportunities, the Phone column holds days open and the estimated
                     ' close time rather than a phone number.
-                    newRow("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString("no") & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToLongTimeString()
+                    newRow("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString() & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToLongTimeString()
                     newRow("LookupDate") = DateTime.Now
                     newRow("DisplayTime") = newRow("LookupDate").toshorttimestring.ToString().ToLower()
                     newRow("DisplayName") = newRow("CompanyName").ToString() & " [" & newRow("FullName").ToString() & " ]"
@@ -395,8 +395,9 @@ Partial Public Class usrNavLookupRadius
         Try
             ' The radius list is refreshed after the dialog closes, however it was closed, so
             ' any change to the query saved in RadiusQueryFileName takes effect.
-            Dim radiusQuery As New frmRadiusQuery(HostApplication, HostFramework, Preferences, RadiusQueryFileName)
-            radiusQuery.ShowDialog()
+            Using radiusQuery As New frmRadiusQuery(HostApplication, HostFramework, Preferences, RadiusQueryFileName)
+                radiusQuery.ShowDialog()
+            End Using
             PopulateContactsFromCurrentContact()
         Catch ex As Exception
             LogError.Write(ex, "btnFilter_Click")
