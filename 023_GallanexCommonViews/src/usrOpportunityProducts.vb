@@ -438,6 +438,7 @@ Public Class usrOpportunityProducts
             Dim qty As Decimal = Decimal.Zero
             If Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Quantity").Value Is Nothing And Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Quantity").Value Is System.DBNull.Value Then qty = CDec(DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Quantity").Value)
             Dim disPrice As Decimal = Decimal.Zero
+            If Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("DiscountPrice").Value Is Nothing And Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("DiscountPrice").Value Is System.DBNull.Value Then disPrice = CDec(DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("DiscountPrice").Value)
             Dim disAmount As Decimal = Decimal.Zero
             If Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Discount").Value Is Nothing And Not DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Discount").Value Is System.DBNull.Value Then disAmount = CDec(DirectCast(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Discount").Value)
             Dim price As Decimal = Decimal.Zero
@@ -474,7 +475,7 @@ Public Class usrOpportunityProducts
                             CType(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("SubTotal").Value = (disPrice * qty)
                     End Select
                 Case "DiscountPrice"
-                    CType(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Discount").Value = Decimal.One - (disPrice / price)
+                    If price <> Decimal.Zero Then CType(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("Discount").Value = Decimal.One - (disPrice / price)
                     CType(sender, Janus.Windows.GridEX.GridEX).GetRow().Cells("SubTotal").Value = (disPrice * qty)
                 Case "Discount"
                     Select Case CustomFormulaType
@@ -920,31 +921,32 @@ Public Class usrOpportunityProducts
 
     Private Sub OpenAddLineItems()
         Try
-            Dim frmSetProducts As New frmSetProducts(HostApplication, HostFramework, Me, PreferencesEntity, GridEX_LineItems.RowCount + 1, Me.ApplicationMode)
-            frmSetProducts.Opportunity = HostApplication.ApplicationState.CurrentOpportunity
-            frmSetProducts.ProductTable = CurrentOpportunityProducts
-            Select Case frmSetProducts.ShowDialog()
-                Case DialogResult.Yes
-                    ' Pending opportunity edits are saved before the new items are attached.
-                    HostApplication.ApplicationState.CurrentOpportunity.Update()
-                    Dim position As Integer = GridEX_LineItems.RowCount
-                    ' The "|"-separated IDs from the dialog get consecutive print orders starting
-                    ' at the current row count. With OK the step is 1; with Yes the step is 2. For
-                    ' example, 3 rows and two products give 3 and 4 with OK, and 3 and 5 with Yes.
-                    Dim ProductArray() As String = frmSetProducts.GuidStringBundled.Split(CType("|", Char))
-                    For Each ProductGuidString As Object In ProductArray
-                        LineItemAdd(CType(ProductGuidString, String), frmSetProducts.OpenAfterAdding, position)
-                        position = position + 2
-                    Next
-                Case DialogResult.OK
-                    HostApplication.ApplicationState.CurrentOpportunity.Update()
-                    Dim position As Integer = GridEX_LineItems.RowCount
-                    Dim ProductArray() As String = frmSetProducts.GuidStringSelected.Split(CType("|", Char))
-                    For Each ProductGuidString As Object In ProductArray
-                        LineItemAdd(CType(ProductGuidString, String), frmSetProducts.OpenAfterAdding, position)
-                        position = position + 1
-                    Next
-            End Select
+            Using frmSetProducts As New frmSetProducts(HostApplication, HostFramework, Me, PreferencesEntity, GridEX_LineItems.RowCount + 1, Me.ApplicationMode)
+                frmSetProducts.Opportunity = HostApplication.ApplicationState.CurrentOpportunity
+                frmSetProducts.ProductTable = CurrentOpportunityProducts
+                Select Case frmSetProducts.ShowDialog()
+                    Case DialogResult.Yes
+                        ' Pending opportunity edits are saved before the new items are attached.
+                        HostApplication.ApplicationState.CurrentOpportunity.Update()
+                        Dim position As Integer = GridEX_LineItems.RowCount
+                        ' The "|"-separated IDs from the dialog get consecutive print orders starting
+                        ' at the current row count. With OK the step is 1; with Yes the step is 2. For
+                        ' example, 3 rows and two products give 3 and 4 with OK, and 3 and 5 with Yes.
+                        Dim ProductArray() As String = frmSetProducts.GuidStringBundled.Split(CType("|", Char))
+                        For Each ProductGuidString As Object In ProductArray
+                            LineItemAdd(CType(ProductGuidString, String), frmSetProducts.OpenAfterAdding, position)
+                            position = position + 2
+                        Next
+                    Case DialogResult.OK
+                        HostApplication.ApplicationState.CurrentOpportunity.Update()
+                        Dim position As Integer = GridEX_LineItems.RowCount
+                        Dim ProductArray() As String = frmSetProducts.GuidStringSelected.Split(CType("|", Char))
+                        For Each ProductGuidString As Object In ProductArray
+                            LineItemAdd(CType(ProductGuidString, String), frmSetProducts.OpenAfterAdding, position)
+                            position = position + 1
+                        Next
+                End Select
+            End Using
             ' Totals are refreshed whatever the dialog returned, including Cancel.
             UpdateProductsTotal()
             RefreshProductList()
@@ -1174,8 +1176,11 @@ Public Class usrOpportunityProducts
                 ' field by that name.
                 fd = New Database.FieldDescriptor("Print Order", "Print Order", CType(4, RecordType), CType(7, Database.FieldDataType))
                 HostFramework.Database.LockDatabase(CType(4, DatabaseLockReason))
-                HostFramework.Fields.Save(fd)
-                HostFramework.Database.UnlockDatabase()
+                Try
+                    HostFramework.Fields.Save(fd)
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                End Try
                 Database.DescriptorBaseManager.ResumeNotification()
                 MessageBox.Show("Success:  a field named 'Print Order' was added to the product table.", "Impact")
             End If

@@ -394,9 +394,9 @@ Public Class usrOpportunityProducts
             Dim xQuantity As Decimal = 0
             If ((Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Quantity").Value Is Nothing) And (Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Quantity").Value Is DBNull.Value)) Then _
             xQuantity = CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Quantity").Value
-            ' xDiscountPrice starts at 0 and is only set from the row inside the Price and
-            ' Discount branches.
             Dim xDiscountPrice As Decimal = 0
+            If ((Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("DiscountPrice").Value Is Nothing) And (Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("DiscountPrice").Value Is DBNull.Value)) Then _
+            xDiscountPrice = CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("DiscountPrice").Value
             Dim xDiscount As Decimal = 0
             If ((Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Discount").Value Is Nothing) And (Not CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Discount").Value Is DBNull.Value)) Then _
             xDiscount = CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Discount").Value
@@ -437,7 +437,7 @@ Public Class usrOpportunityProducts
                     End Select
 
                 Case "DiscountPrice"
-                    CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Discount").Value = 1 - (xDiscountPrice / xPrice)
+                    If xPrice <> 0 Then CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("Discount").Value = 1 - (xDiscountPrice / xPrice)
                     CType(sender, Janus.Windows.GridEX.GridEX).GetRow.Cells("SubTotal").Value = xDiscountPrice * xQuantity
 
 
@@ -976,28 +976,29 @@ Public Class usrOpportunityProducts
         Try
 
 
-            Dim xFrmSetProducts As New frmSetProducts(HostApplication, HostFramework, Me, PreferencesEntity, GridEX_LineItems.RowCount + 1)
-            xFrmSetProducts.Opportunity = HostApplication.ApplicationState.CurrentOpportunity
-            xFrmSetProducts.GridEx() = GridEX_LineItems
-            xFrmSetProducts.ProductTable() = CurrentOpportunityProducts
-            Select Case xFrmSetProducts.ShowDialog
-                Case System.Windows.Forms.DialogResult.Yes
+            Using xFrmSetProducts As New frmSetProducts(HostApplication, HostFramework, Me, PreferencesEntity, GridEX_LineItems.RowCount + 1)
+                xFrmSetProducts.Opportunity = HostApplication.ApplicationState.CurrentOpportunity
+                xFrmSetProducts.GridEx() = GridEX_LineItems
+                xFrmSetProducts.ProductTable() = CurrentOpportunityProducts
+                Select Case xFrmSetProducts.ShowDialog
+                    Case System.Windows.Forms.DialogResult.Yes
 
-                    ' The opportunity is saved before products are added to it.
-                    HostApplication.ApplicationState.CurrentOpportunity.Update()
+                        ' The opportunity is saved before products are added to it.
+                        HostApplication.ApplicationState.CurrentOpportunity.Update()
 
-                    For Each BundledGuid In xFrmSetProducts.GuidStringBundled.Split("|"c)
-                        Me.LineItemAdd(BundledGuid)
-                    Next
+                        For Each BundledGuid In xFrmSetProducts.GuidStringBundled.Split("|"c)
+                            Me.LineItemAdd(BundledGuid)
+                        Next
 
-                Case System.Windows.Forms.DialogResult.OK
-                    HostApplication.ApplicationState.CurrentOpportunity.Update()
+                    Case System.Windows.Forms.DialogResult.OK
+                        HostApplication.ApplicationState.CurrentOpportunity.Update()
 
-                    For Each SelectedGuid In xFrmSetProducts.GuidStringSelected.Split("|"c)
-                        Me.LineItemAdd(SelectedGuid)
-                    Next
+                        For Each SelectedGuid In xFrmSetProducts.GuidStringSelected.Split("|"c)
+                            Me.LineItemAdd(SelectedGuid)
+                        Next
 
-            End Select
+                End Select
+            End Using
             ' Totals and the list are refreshed after the dialog even when it was cancelled.
             Me.UpdateProductsTotal()
             Me.RefreshProductList()
