@@ -234,7 +234,7 @@ Partial Class usrChartGeneric
         'mnuOpen
         '
         Me.mnuOpen.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Text
-        Me.mnuOpen.ImageKey = "tb_open.png"
+        Me.mnuOpen.ImageKey = "open-icon.png"
         Me.mnuOpen.Key = "mnuOpen"
         Me.mnuOpen.Name = "mnuOpen"
         Me.mnuOpen.Text = "Open"

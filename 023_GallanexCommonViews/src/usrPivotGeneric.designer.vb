@@ -224,7 +224,7 @@ Partial Class usrPivotGeneric
         'mnuOpen
         '
         Me.mnuOpen.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.TextImage
-        Me.mnuOpen.ImageKey = "tb_open.png"
+        Me.mnuOpen.ImageKey = "open-icon.png"
         Me.mnuOpen.Key = "mnuOpen"
         Me.mnuOpen.Name = "mnuOpen"
         Me.mnuOpen.Text = "Open"
