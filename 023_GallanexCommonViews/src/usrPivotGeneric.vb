@@ -274,9 +274,9 @@ Public Class usrPivotGeneric
                         PivotNew()
                 End Select
             End If
-            ' This runs after every command, even a cancelled one. It re-reads toolbar visibility
-            ' and reloads the drop-down and the layout from the current layout file.
-            LoadPreferences(PreferencesEntity)
+            ' This runs after every command, even a cancelled one. It reloads the drop-down so new
+            ' layout files appear, and leaves the grid's current layout as it is.
+            LoadDropDown()
         Catch ex As Exception
             LogError.Write(ex, "Pivot:UiCommandManagerPivot_CommandClick")
         End Try

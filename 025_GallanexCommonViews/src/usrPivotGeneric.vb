@@ -188,9 +188,8 @@ Public Class usrPivotGeneric
         End Try
     End Sub
     ''' <summary>
-    ''' The shared event is raised first. Afterwards LoadPreferences always runs, even when no
-    ''' command ran, which reapplies toolbar visibility, refills the layout list and reloads the
-    ''' current layout.
+    ''' The shared event is raised first. Afterwards the layout list is always refilled, even when
+    ''' no command ran, and the grid's current layout is left as it is.
     ''' </summary>
     Private Sub UiCommandManagerPivot_CommandClick(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles UiCommandManagerPivot.CommandClick
         Try
@@ -202,9 +201,10 @@ Public Class usrPivotGeneric
                     Case mnuDesign.Key
                         OpenDashboardDesign()
                     Case mnuNew.Key
-                        ' PivotNew only changes the current file path; the reload after this
-                        ' Select then finds the file missing and creates it with default fields.
+                        ' PivotNew only changes the current file path; the reload then finds the
+                        ' file missing and creates it with default fields.
                         PivotNew()
+                        LoadLayout()
                     Case mnuPrint.Key
                         PivotPrint()
                     Case mnuOpen.Key
@@ -214,8 +214,7 @@ Public Class usrPivotGeneric
                     Case mnuDuplicate.Key
                         PivotSaveAs()
                     Case mnuToolbar.Key
-                        ' The flag is stored before the reload below, which reads it again to set
-                        ' visibility.
+                        ' The flag is stored and the toolbar shown or hidden at once.
                         If Me.PreferencesEntity.GetValue(Me.EntityViewMode.ToString & "." & Me.EntityTabMode.ToString & ".Pivot.Component.Toolbar.Visible") = "TRUE" Then
                             Me.PreferencesEntity.SetValue(Me.EntityViewMode.ToString & "." & Me.EntityTabMode.ToString & ".Pivot.Component.Toolbar.Visible", "FALSE")
                             Me.UiToolbarPivot.Visible = False
@@ -227,8 +226,7 @@ Public Class usrPivotGeneric
                         PivotExport()
                 End Select
             End If
-            '--- Load Preferences
-            LoadPreferences(Me.PreferencesEntity)
+            LoadDropDown()
 
         Catch ex As Exception
             LogError.Write(ex, "Pivot:UiCommandManagerPivot_CommandClick")
