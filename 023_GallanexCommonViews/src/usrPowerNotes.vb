@@ -444,7 +444,8 @@ Public Class usrPowerNotes
         oDSPowerNotes.Tables("PowerNotes").AcceptChanges()
       End If
     Catch ex As Exception
-
+      MessageBox.Show("Error converting note to activity: " & ex.Message)
+      LogError.Write(ex, "mnuPowerNotesConvert_Click")
     End Try
   End Sub
 

@@ -382,7 +382,8 @@ Partial Public Class usrPowerNotes
                 usrPowerNotes.oDSPowerNotes.Tables("PowerNotes").AcceptChanges()
             End If
         Catch ex As Exception
-
+            MessageBox.Show("Error converting note to activity: " & ex.Message)
+            Gallanex.Common.Utilities.LogError.Write(ex, "mnuPowerNotesConvert_Click")
         End Try
     End Sub
 

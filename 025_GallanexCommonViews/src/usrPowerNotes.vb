@@ -440,6 +440,8 @@ Public Class usrPowerNotes
                 Me.oDSPowerNotes.Tables("PowerNotes").AcceptChanges()
             End If
         Catch oEx As System.Exception
+            MessageBox.Show("Error converting note to activity: " & oEx.Message)
+            Utilities.LogError.Write(oEx, "mnuPowerNotesConvert_Click")
         End Try
     End Sub
 
