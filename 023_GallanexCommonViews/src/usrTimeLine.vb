@@ -272,7 +272,8 @@ Public Class usrTimeLine
             lDrawNextIcon = False
             lDrawPreviousIcon = False
             If TypeOf e.Item.Tag Is Act.Framework.Activities.Activity Then
-                xBotTextOffset = 0
+                ' The subject is raised above the comments line, as on project cards.
+                xBotTextOffset = -18
                 ' Places the arrow icons near the bottom of the row. With RowHeight 30 this gives
                 ' 8, and adding yImagetOffset 4 puts the arrow 12 px below the card top.
                 ypictOffset = Me.timeLine1.RowHeight - 22
@@ -283,13 +284,16 @@ Public Class usrTimeLine
                     xBotTextOffset = -18
                     ypictOffset = Me.timeLine1.RowHeight - 22
                 Else
+                    xBotTextOffset = -18
                     ypictOffset = 0
                 End If
             End If
             e.PaintBackground()
             ' Width and height are reduced by 1 so the 1 px border stays inside e.Bounds and is
             ' not clipped on the right and bottom edges.
-            DrawRoundRect(e.Graphics, New Pen(Color.Gray, 1), e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
+            Using borderPen As New Pen(Color.Gray, 1)
+                DrawRoundRect(e.Graphics, borderPen, e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
+            End Using
             Dim format As StringFormat
             format = New StringFormat
             format.LineAlignment = StringAlignment.Far
@@ -320,6 +324,7 @@ Public Class usrTimeLine
             ' Comments use the same bottom-aligned format as the subject, offset by
             ' xTopTextOffset.
             e.Graphics.DrawString(e.Item.Comments, Me.timeLine1.Font, e.ForeBrush, drawRectStringFormat, format)
+            format.Dispose()
 
             If TypeOf e.Item.Tag Is Act.Framework.Activities.Activity Then
                 ' Activities show their type icon; the icon is skipped when the type has no image.
@@ -480,7 +485,7 @@ Public Class usrTimeLine
 
             Catch
                 'If timescale validation throws an error, alert user
-                MessageBox.Show(Me, "TIMELINE: An upper tier has less time per tick than one of the tiers below it.\nTry the following:\n-Change the value in the tier's interval box.\n-Change the number of units you want displayed in the tier's count box.", "TimeLine Sample", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(Me, "TIMELINE: An upper tier has less time per tick than one of the tiers below it." & vbCrLf & "Try the following:" & vbCrLf & "-Change the value in the tier's interval box." & vbCrLf & "-Change the number of units you want displayed in the tier's count box.", "TimeLine Sample", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
 
         Catch ex As Exception
@@ -640,14 +645,15 @@ Public Class usrTimeLine
                     fullpath = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & Me.UsrViewCalendar.EntityNameProject & ".jpg"
                     If System.IO.File.Exists(fullpath) Then
                         Using result As New System.IO.FileStream(fullpath, IO.FileMode.Open)
-                            srcImage = Drawing.Image.FromStream(result)
+                            Using loaded As Drawing.Image = Drawing.Image.FromStream(result)
+                                srcImage = New Bitmap(loaded)
+                            End Using
                         End Using
                     End If
                     ' Project cards use a 16 px thumbnail, whichever source image was chosen.
                     ProjectImage = Images.CreateThumbNail(srcImage, 16)
                 Else
-                    ' With no project image, DrawTimeLineArea draws no icon on project cards and
-                    ' keeps their text offset unchanged.
+                    ' With no project image, DrawTimeLineArea draws no icon on project cards.
                     ProjectImage = Nothing
                 End If
             Catch ex As Exception

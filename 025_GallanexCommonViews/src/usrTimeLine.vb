@@ -269,7 +269,8 @@ Public Class usrTimeLine
             lDrawPreviousIcon = False
             If TypeOf e.Item.Tag Is Activity Then
                 'Row Height and icon size are always fixed
-                xBotTextOffset = 0
+                ' The subject is raised above the comments line, as on project cards.
+                xBotTextOffset = -18
                 ' The icons are 22 pixels, so this puts the arrow icons at the bottom of the row.
                 ' With the default RowHeight of 30 the offset is 8.
                 ypictOffset = timeLine1.RowHeight - 22  ' row height & image size
@@ -280,6 +281,7 @@ Public Class usrTimeLine
                     xBotTextOffset = -18
                     ypictOffset = timeLine1.RowHeight - 22  ' row height & image size
                 Else
+                    xBotTextOffset = -18
                     ypictOffset = 0
                 End If
 
@@ -289,9 +291,11 @@ Public Class usrTimeLine
             e.PaintBackground()
 
             ' Width and height are reduced by 1 so the 1-pixel pen stays inside the bar's bounds.
-            DrawRoundRect(e.Graphics, _
-             New Pen(Color.Gray, 1), _
-             e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
+            Using borderPen As New Pen(Color.Gray, 1)
+                DrawRoundRect(e.Graphics, _
+                 borderPen, _
+                 e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
+            End Using
             'setup string format to contain an Ellipsis when cut off
             Dim stringFormat As New StringFormat()
             ' Far alignment puts the text at the bottom of its rectangle. The Y offsets below move
@@ -328,6 +332,7 @@ Public Class usrTimeLine
                e.ForeBrush, _
                New Rectangle(xValue + xPictureSize, e.Bounds.Y + xTopTextOffset, e.Bounds.Width, e.Bounds.Height), _
                stringFormat)
+            stringFormat.Dispose()
             'Draw the icon if there is one
             If TypeOf e.Item.Tag Is Activity Then
                 ' An activity type may have no image. The bar is then drawn without an icon.
@@ -665,7 +670,9 @@ Public Class usrTimeLine
                     Dim strFile As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\" & "Gallanex" & "\" & "Toolkit" & "\" & Me.UsrViewCalendar.EntityNameProject & ".jpg"
                     If IO.File.Exists(strFile) = True Then
                         Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
-                            bm = CType(Bitmap.FromStream(fs), Bitmap)
+                            Using loaded As Image = Bitmap.FromStream(fs)
+                                bm = New Bitmap(loaded)
+                            End Using
                         End Using
                     End If
                     ' Scaled to a 16-pixel thumbnail. Any failure while loading leaves
