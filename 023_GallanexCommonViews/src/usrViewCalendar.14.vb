@@ -256,12 +256,15 @@ Partial Public Class UsrViewCalendar
             If Not LastOwner Is Nothing Then
                 'Set the last selected Owner
                 If Schedule1.Owners.Count > 0 Then
-                    If Schedule1.Owners.IndexOf(LastOwner) > -1 Then
-                        ' The previous owner is selected again only when the collection still
-                        ' contains it. It is then looked up by its Value, which is the Column2
-                        ' text shown in the header.
-                        Schedule1.CurrentOwner = Schedule1.Owners(LastOwner.Value)
-                    End If
+                    ' The previous owner is selected again only when the collection still
+                    ' contains an owner with the same Value, which is the Column2 text shown in
+                    ' the header.
+                    For Each RebuiltOwner As Schedule.ScheduleAppointmentOwner In Schedule1.Owners
+                        If Object.Equals(RebuiltOwner.Value, LastOwner.Value) Then
+                            Schedule1.CurrentOwner = RebuiltOwner
+                            Exit For
+                        End If
+                    Next
                 End If
             End If
 
@@ -489,9 +492,12 @@ Partial Public Class UsrViewCalendar
             If Not LastOwner Is Nothing Then
                 'Set the last selected Owner
                 If ScheduleDayView.Owners.Count > 0 Then
-                    If ScheduleDayView.Owners.IndexOf(LastOwner) > -1 Then
-                        ScheduleDayView.CurrentOwner = ScheduleDayView.Owners(LastOwner.Value)
-                    End If
+                    For Each RebuiltOwner As Schedule.ScheduleAppointmentOwner In ScheduleDayView.Owners
+                        If Object.Equals(RebuiltOwner.Value, LastOwner.Value) Then
+                            ScheduleDayView.CurrentOwner = RebuiltOwner
+                            Exit For
+                        End If
+                    Next
                 End If
             End If
 

@@ -259,13 +259,16 @@ Partial Public Class UsrViewCalendar
 				End Select
 			End If
 
-			' The earlier selection is restored only when the rebuilt list still contains that
-			' owner; otherwise the schedule's own choice stands.
+			' The earlier selection is restored only when the rebuilt list still contains an
+			' owner with the same Value; otherwise the schedule's own choice stands.
 			If lastOwner IsNot Nothing Then
 				If Schedule1.Owners.Count > 0 Then
-					If Schedule1.Owners.IndexOf(lastOwner) > -1 Then
-						Schedule1.CurrentOwner = Schedule1.Owners.Item(lastOwner.Value)
-					End If
+					For Each RebuiltOwner As Janus.Windows.Schedule.ScheduleAppointmentOwner In Schedule1.Owners
+						If Object.Equals(RebuiltOwner.Value, lastOwner.Value) Then
+							Schedule1.CurrentOwner = RebuiltOwner
+							Exit For
+						End If
+					Next
 				End If
 			End If
 		Catch ex As System.Exception
