@@ -175,7 +175,7 @@ Partial Public Class usrViewGeneric
                             If CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias IsNot Nothing Then
                                 sortText += IIf(sortText <> String.Empty, ", ", "") & "OPPORTUNITY.[" & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias & _
                                 "]" & IIf(criterium.Order = ComponentModel.ListSortDirection.Ascending, " ASC ", " DESC ")
-                                Exit For
+                                Continue For
                             ElseIf CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).DisplayName IsNot Nothing Then
                                 ' Only these two display names get underscores: "Record Manager"
                                 ' becomes OPPORTUNITY.[Record_Manager]. Other display names keep
@@ -190,7 +190,7 @@ Partial Public Class usrViewGeneric
                                     sortText += IIf(sortText <> String.Empty, ", ", "") & "OPPORTUNITY.[" & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).DisplayName & _
                                     "]" & IIf(criterium.Order = ComponentModel.ListSortDirection.Ascending, " ASC ", " DESC ")
                                 End If
-                                Exit For
+                                Continue For
                             End If
                         End If
                     End If
@@ -260,12 +260,12 @@ Partial Public Class usrViewGeneric
                                         columnName = "PRIVATE"
                                     ElseIf CType(criterium.Property, PropertyDescriptor).Name = "CreateUserName" Then
                                         columnName = "RECORD_CREATOR"
-                                    ElseIf CType(criterium.Property, PropertyDescriptor).Name = "EndDate" And CType(DirectCast(DirectCast(tempColumn.Tag, Act.Framework.Histories.HistoryFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then
+                                    ElseIf CType(criterium.Property, PropertyDescriptor).Name = "EndDate" AndAlso CType(DirectCast(DirectCast(tempColumn.Tag, Act.Framework.Histories.HistoryFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then
                                         ' EndDate maps to END_DATE_TIME only for fields from
                                         ' TBL_HISTORY or TBL_ATTACHMENT. From any other table it
                                         ' stays "EndDate".
                                         columnName = "END_DATE_TIME"
-                                    ElseIf CType(criterium.Property, PropertyDescriptor).Name = "EndDate" And CType(DirectCast(DirectCast(tempColumn.Tag, Act.Framework.Histories.HistoryFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then
+                                    ElseIf CType(criterium.Property, PropertyDescriptor).Name = "EndDate" AndAlso CType(DirectCast(DirectCast(tempColumn.Tag, Act.Framework.Histories.HistoryFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor), Act.Framework.ComponentModel.BaseFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then
                                         columnName = "END_DATE_TIME"
                                     End If
 

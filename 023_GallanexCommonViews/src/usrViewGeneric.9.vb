@@ -282,9 +282,9 @@ Partial Public Class usrViewGeneric
                                             sName = "PRIVATE"
                                         ElseIf SortCriteria.Property.Name = "CreateUserName" Then
                                             sName = "RECORD_CREATOR"
-                                        ElseIf SortCriteria.Property.Name = "EndDate" And DirectCast(column.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then
+                                        ElseIf SortCriteria.Property.Name = "EndDate" AndAlso DirectCast(column.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_HISTORY" Then
                                             sName = "END_DATE_TIME"
-                                        ElseIf SortCriteria.Property.Name = "EndDate" And DirectCast(column.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then
+                                        ElseIf SortCriteria.Property.Name = "EndDate" AndAlso DirectCast(column.Tag, Act.Framework.Histories.HistoryFieldDescriptor).TableName.ToUpper = "TBL_ATTACHMENT" Then
                                             sName = "END_DATE_TIME"
                                         End If
                                         ' Note text on a note host table is sorted by the
