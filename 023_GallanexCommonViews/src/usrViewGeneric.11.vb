@@ -252,7 +252,7 @@ Partial Public Class usrViewGeneric
                                 End If
                             End If
                             Dim str As String
-                            For Each str In CType(Me.usrChartGeneric.ChartControl1.Series(0), DevExpress.XtraCharts.SeriesBase).ValueDataMembers
+                            For Each str In CType(serie, DevExpress.XtraCharts.SeriesBase).ValueDataMembers
                                 If str <> String.Empty Then
                                     Dim strChartSelect As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, str, , , EntityManager) + " AS [" + str + "]"
                                     If strChartSelect IsNot String.Empty Then

@@ -385,7 +385,7 @@ Partial Public Class usrViewGeneric
                                 End If
                             End If
                         End If
-                        For Each objValueDataMember As String In CType(Me.usrChartGeneric.ChartControl1.Series(0), Global.DevExpress.XtraCharts.SeriesBase).ValueDataMembers
+                        For Each objValueDataMember As String In CType(objSerie, Global.DevExpress.XtraCharts.SeriesBase).ValueDataMembers
                             If Not objValueDataMember = String.Empty Then
                                 Dim stValueDataMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objValueDataMember, Nothing, False, Me.EntityManager) & " AS [" & objValueDataMember & "]"
                                 If Not stValueDataMember Is String.Empty Then
