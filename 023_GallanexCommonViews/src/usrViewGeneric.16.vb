@@ -53,9 +53,9 @@ Partial Public Class usrViewGeneric
                 End If
 
                 ' A missing or blank Value on any item stops the whole conversion and returns
-                ' String.Empty, not just this item. IsNull and NotNull items also need a
-                ' non-blank Value to get past this check.
-                If col = String.Empty Then
+                ' String.Empty, not just this item. IsNull and NotNull items take no Value
+                ' and pass this check.
+                If col = String.Empty AndAlso item.Operator <> OperatorEnum.IsNull AndAlso item.Operator <> OperatorEnum.NotNull Then
                     Return String.Empty
                 End If
 
@@ -251,7 +251,7 @@ Partial Public Class usrViewGeneric
                         ElseIf item.Operator = OperatorEnum.NotContains Then
                             Select Case (item.Value.ToString().ToUpper)
                                 Case "TODAY"
-                                    temp = "(" + columnName + " " + GetSQLDate("1") + ")"
+                                    temp = "(" + columnName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & columnName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
 
                                 Case Else
                                     temp = "(" + columnName & _
@@ -293,9 +293,9 @@ Partial Public Class usrViewGeneric
 
                                 Case Else
                                     If IsDate(item.Value) Then
-                                        temp = "(" + columnName & ">='" & Date.Parse(item.Value.ToString()).ToString("yyyy/MM/dd") & "')"
+                                        temp = "(" + columnName & ">='" & Date.Parse(item.Value.ToString()).AddDays(1).ToString("yyyy/MM/dd") & "')"
                                     Else
-                                        temp = "(" + columnName + ">='" + item.Value.ToString().Replace("'", "''") + "')"
+                                        temp = "(" + columnName + ">'" + item.Value.ToString().Replace("'", "''") + "')"
                                     End If
 
                             End Select
@@ -352,14 +352,14 @@ Partial Public Class usrViewGeneric
                                 Case "TODAY"
                                     temp = columnName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
-                                    temp = columnName & " <= '" & Date.Parse(item.Value.ToString()).ToString("yyyy/MM/dd") & "'"
+                                    temp = columnName & " < '" & Date.Parse(item.Value.ToString()).AddDays(1).ToString("yyyy/MM/dd") & "'"
                             End Select
 
                         ElseIf item.Operator = OperatorEnum.WithinRangeInclusive Then
-                            temp = columnName & "<= '" &
+                            temp = columnName & ">= '" &
                                 Date.Parse(item.Value.ToString()).ToString("yyyy/MM/dd") & "' AND " &
-                                columnName & "> '" &
-                                Date.Parse(item.Value2.ToString()).ToString("yyyy/MM/dd") & "'"
+                                columnName & "< '" &
+                                Date.Parse(item.Value2.ToString()).AddDays(1).ToString("yyyy/MM/dd") & "'"
 
                         ElseIf item.Operator = OperatorEnum.IsNull Then
                             temp = columnName & " Is Null "
@@ -403,12 +403,12 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf item.Operator = OperatorEnum.NotWithinPast Then
-                            ' Value is a day count. With 7 the range runs from midnight seven
-                            ' days ago up to, but not including, tomorrow's midnight, so today
-                            ' is included. CInt throws on non-numeric text, and the outer
+                            ' Value is a day count. With 7 this keeps values before midnight
+                            ' seven days ago or from tomorrow's midnight on, so today is
+                            ' excluded. CInt throws on non-numeric text, and the outer
                             ' Catch then returns String.Empty.
-                            temp = columnName + ">= '" & Now.Date.AddDays(-(CInt(item.Value))).ToString("yyyy/MM/dd") & "' AND " _
-                                    + columnName + "< '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
+                            temp = "(" + columnName + "< '" & Now.Date.AddDays(-(CInt(item.Value))).ToString("yyyy/MM/dd") & "' OR " _
+                                    + columnName + ">= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "')"
 
                         ElseIf item.Operator = OperatorEnum.NotWithinNext Then
                             ' The cutoff comes from the server clock. With Value 10 this keeps
@@ -416,10 +416,10 @@ Partial Public Class usrViewGeneric
                             temp = columnName & " > CAST(DateAdd(dd, " & CStr(CInt(item.Value)) + " , GetDate()) AS Date)"
 
                         ElseIf item.Operator = OperatorEnum.WithinNext Then
-                            ' Both bounds are exclusive. With Value 3 this covers the rest of
-                            ' today plus the next three days, and a value stamped exactly at
-                            ' today's midnight is left out.
-                            temp = columnName & "> '" & Now.Date.ToString("yyyy/MM/dd") & "' AND " _
+                            ' The lower bound is inclusive and the upper exclusive. With Value 3
+                            ' this covers all of today plus the next three days, including a
+                            ' value stamped exactly at today's midnight.
+                            temp = columnName & ">= '" & Now.Date.ToString("yyyy/MM/dd") & "' AND " _
                                     + columnName & "< '" & Now.Date.AddDays(CInt(item.Value) + 1).ToString("yyyy/MM/dd") & "'"
 
                         End If
@@ -450,7 +450,7 @@ Partial Public Class usrViewGeneric
 
                                 Case FieldDataType.Currency, FieldDataType.Decimal, FieldDataType.Number
                                     '   convert the column's content to String then test
-                                    temp = " convert(" + columnName + ", 'System.String') = '%" + (CStr(col).Replace("'", "''")) + "'"
+                                    temp = " convert(" + columnName + ", 'System.String') like '%" + (CStr(col).Replace("'", "''")) + "'"
 
                                 Case Else
                                     temp = columnName + " like '%" + CStr(col).Replace("'", "''") + "'"
@@ -464,7 +464,7 @@ Partial Public Class usrViewGeneric
 
                                 Case FieldDataType.Currency, FieldDataType.Decimal, FieldDataType.Number
                                     '   convert the column's content to String then test
-                                    temp = " convert(" + columnName + ", 'System.String') = '%" + (CStr(col).Replace("'", "''")) + "%'"
+                                    temp = " convert(" + columnName + ", 'System.String') like '%" + (CStr(col).Replace("'", "''")) + "%'"
 
                                 Case Else
                                     temp = columnName + " like '%" + CStr(col).Replace("'", "''") + "%'"
@@ -477,7 +477,7 @@ Partial Public Class usrViewGeneric
 
                                 Case FieldDataType.Currency, FieldDataType.Decimal, FieldDataType.Number
                                     '   convert the column's content to String then test
-                                    temp = " convert(" + columnName + ", 'System.String') <> '%" + (CStr(col).Replace("'", "''")) + "%'"
+                                    temp = " convert(" + columnName + ", 'System.String') not like '%" + (CStr(col).Replace("'", "''")) + "%'"
 
                                 Case Else
                                     ' The IS NULL arm keeps empty fields in the result. NOT

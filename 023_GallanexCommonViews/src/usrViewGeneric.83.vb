@@ -187,7 +187,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') = '%" & Value1.Replace("'", "''") & "'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') like '%" & Value1.Replace("'", "''") & "'"
                                 Case Else
                                     ConditionString &= " like '%" & Value1.Replace("'", "''") & "'"
                             End Select
@@ -196,7 +196,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') = '%" & Value1.Replace("'", "''") & "%'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     ConditionString &= " like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
@@ -205,7 +205,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " <> '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') <> '%" & Value1.Replace("'", "''") & "%'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') not like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     ConditionString &= " not like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
@@ -457,7 +457,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') = '%" & Value1.Replace("'", "''") & "'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') like '%" & Value1.Replace("'", "''") & "'"
                                 Case Else
                                     ConditionString &= " like '%" & Value1.Replace("'", "''") & "'"
                             End Select
@@ -466,7 +466,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') = '%" & Value1.Replace("'", "''") & "%'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     ConditionString &= " like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
@@ -475,7 +475,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " <> '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    ConditionString = " convert(" & FieldName & ", 'System.String') <> '%" & Value1.Replace("'", "''") & "%'"
+                                    ConditionString = " convert(" & FieldName & ", 'System.String') not like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     ConditionString &= " not like '%" & Value1.Replace("'", "''") & "%'"
                             End Select

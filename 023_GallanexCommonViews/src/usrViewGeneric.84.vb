@@ -190,7 +190,7 @@ Partial Public Class usrViewGeneric
                             strWhere &= " = '" & strValue1.Replace("'", "''") & "'"
                         Case TypeCode.Decimal
 
-                            strWhere = " convert(" & strWhereField & ", 'System.String') = '%" & strValue1.Replace("'", "''") & "'"
+                            strWhere = " convert(" & strWhereField & ", 'System.String') like '%" & strValue1.Replace("'", "''") & "'"
                         Case Else
                             strWhere &= " like '%" & strValue1.Replace("'", "''") & "'"
                     End Select
@@ -203,7 +203,7 @@ Partial Public Class usrViewGeneric
                             strWhere &= " = '" & strValue1.Replace("'", "''") & "'"
                         Case TypeCode.Decimal
 
-                            strWhere = " convert(" & strWhereField & ", 'System.String') = '%" & strValue1.Replace("'", "''") & "%'"
+                            strWhere = " convert(" & strWhereField & ", 'System.String') like '%" & strValue1.Replace("'", "''") & "%'"
                         Case Else
 
                             strWhere &= " like '%" & strValue1.Replace("'", "''") & "%'"
@@ -216,7 +216,7 @@ Partial Public Class usrViewGeneric
                             strWhere &= " <> '" & strValue1.Replace("'", "''") & "'"
                         Case TypeCode.Decimal
 
-                            strWhere = " convert(" & strWhereField & ", 'System.String') <> '%" & strValue1.Replace("'", "''") & "%'"
+                            strWhere = " convert(" & strWhereField & ", 'System.String') not like '%" & strValue1.Replace("'", "''") & "%'"
                         Case Else
                             strWhere &= " not like '%" & strValue1.Replace("'", "''") & "%'"
                     End Select

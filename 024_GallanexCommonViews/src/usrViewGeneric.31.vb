@@ -231,7 +231,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') = '%" & Value1.Replace("'", "''") & "'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') like '%" & Value1.Replace("'", "''") & "'"
                                 Case Else
                                     WhereClause &= " like '%" & Value1.Replace("'", "''") & "'"
                             End Select
@@ -241,7 +241,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') = '%" & Value1.Replace("'", "''") & "%'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     WhereClause &= " like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
@@ -252,7 +252,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " <> '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') <> '%" & Value1.Replace("'", "''") & "%'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') not like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     WhereClause &= " not like '%" & Value1.Replace("'", "''") & "%'"
                             End Select

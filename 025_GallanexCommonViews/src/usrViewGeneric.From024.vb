@@ -338,7 +338,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') = '%" & Value1.Replace("'", "''") & "'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') like '%" & Value1.Replace("'", "''") & "'"
                                 Case Else
                                     WhereClause &= " like '%" & Value1.Replace("'", "''") & "'"
                             End Select
@@ -348,7 +348,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') = '%" & Value1.Replace("'", "''") & "%'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     WhereClause &= " like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
@@ -359,7 +359,7 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " <> '" & Value1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') <> '%" & Value1.Replace("'", "''") & "%'"
+                                    WhereClause = " convert(" & ColumnSelect & ", 'System.String') not like '%" & Value1.Replace("'", "''") & "%'"
                                 Case Else
                                     WhereClause &= " not like '%" & Value1.Replace("'", "''") & "%'"
                             End Select
