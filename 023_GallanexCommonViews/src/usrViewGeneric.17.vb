@@ -17,8 +17,8 @@ Partial Public Class usrViewGeneric
     ''' <summary>
     ''' Builds the filter text by walking the criteria in order. Each criterion becomes one
     ''' condition, wrapped in its own parenthesis counts and followed by the AND or OR it carries.
-    ''' The caller gets an empty string in two cases: any criterion has a blank first value, or any
-    ''' step throws.
+    ''' The caller gets an empty string in two cases: any criterion other than an is-empty or
+    ''' is-not-empty one has a blank first value, or any step throws.
     ''' </summary>
     Private Function ConvertACTCriteriatoSQLWhereString(ByVal criteriaItems() As Criteria) As String
         Try
@@ -38,9 +38,10 @@ Partial Public Class usrViewGeneric
                     s2 = c.Value2.ToString.Trim
                 End If
 
-                ' One blank first value throws away everything built so far, not just this row. An
+                ' Outside the is-empty and is-not-empty operators, one blank first value throws away
+                ' everything built so far, not just this row. An
                 ' incomplete row therefore yields no filter at all rather than a partial one.
-                If s1 = String.Empty Then
+                If s1 = String.Empty AndAlso c.Operator <> CType(100, OperatorEnum) AndAlso c.Operator <> CType(101, OperatorEnum) Then
                     ConvertACTCriteriatoSQLWhereString = String.Empty
                     Exit Function
                 End If
@@ -237,7 +238,7 @@ Partial Public Class usrViewGeneric
                         ElseIf c.Operator = CType(14, OperatorEnum) Then
                             Select Case c.Value.ToString.ToUpper
                                 Case "TODAY"
-                                    sCurrentCritText = "(" & colName & " " & GetSQLDate("1") & ")"
+                                    sCurrentCritText = "(" & colName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & colName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
 
                                 Case Else
                                     ' This is the complement of the one-day range: before day D,
@@ -275,7 +276,7 @@ Partial Public Class usrViewGeneric
                                 Case Else
                                     If IsDate(c.Value) Then
 
-                                        sCurrentCritText = "(" & colName & ">='" & Date.Parse(c.Value.ToString).ToString("yyyy/MM/dd") & "')"
+                                        sCurrentCritText = "(" & colName & ">='" & Date.Parse(c.Value.ToString).AddDays(1).ToString("yyyy/MM/dd") & "')"
 
                                     Else
                                         sCurrentCritText = "(" & colName & ">='" & c.Value.ToString.Replace("'", "''") & "')"
@@ -331,7 +332,7 @@ Partial Public Class usrViewGeneric
                                 Case "TODAY"
                                     sCurrentCritText = colName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
-                                    sCurrentCritText = colName & " <= '" & Date.Parse(c.Value.ToString).ToString("yyyy/MM/dd") & "'"
+                                    sCurrentCritText = colName & " < '" & Date.Parse(c.Value.ToString).AddDays(1).ToString("yyyy/MM/dd") & "'"
                             End Select
 
                         ElseIf c.Operator = CType(9, OperatorEnum) Then
@@ -365,7 +366,7 @@ Partial Public Class usrViewGeneric
                                     sCurrentCritText = "(" & colName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & colName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
                                 Case Else
                                     If IsDate(c.Value.ToString) Then
-                                        sCurrentCritText = colName & "< '" & Date.Parse(CType(c.Value, Integer)).ToString("yyyy/MM/dd") & "'"
+                                        sCurrentCritText = colName & "< '" & Date.Parse(c.Value.ToString).ToString("yyyy/MM/dd") & "'"
                                     Else
                                         ' A non-date value counts days back from the database
                                         ' server's clock, cast to a date to drop the time. For
@@ -376,11 +377,10 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(12, OperatorEnum) Then
-                            ' Covers the last N days through the end of today, using the client
-                            ' clock. N = 7 gives col >= today-7 AND col < tomorrow, which is eight
-                            ' calendar days. A non-integer value throws and ends in an empty
-                            ' result.
-                            sCurrentCritText = colName & ">= '" & Now.Date.AddDays(-CType(c.Value, Integer)).ToString("yyyy/MM/dd") & "' AND " & colName & "< '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
+                            ' Keeps what lies outside the last N days through the end of today,
+                            ' using the client clock. N = 7 gives col < today-7 OR col >= tomorrow.
+                            ' A non-integer value throws and ends in an empty result.
+                            sCurrentCritText = "(" & colName & "< '" & Now.Date.AddDays(-CType(c.Value, Integer)).ToString("yyyy/MM/dd") & "' OR " & colName & ">= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "')"
 
                         ElseIf c.Operator = CType(16, OperatorEnum) Then
                             ' Counts N days forward from the server's clock, cast to a date. For
@@ -389,9 +389,9 @@ Partial Public Class usrViewGeneric
                             sCurrentCritText = colName & " > CAST(DateAdd(dd, " & Val(c.Value.ToString) & " , GetDate()) AS Date)"
 
                         ElseIf c.Operator = CType(13, OperatorEnum) Then
-                            ' Covers the next N days, strictly after today's midnight. N = 3 gives
-                            ' col > today AND col < today+4.
-                            sCurrentCritText = colName & "> '" & Now.Date.ToString("yyyy/MM/dd") & "' AND " & colName & "< '" & Now.Date.AddDays(CType(c.Value, Integer) + 1).ToString("yyyy/MM/dd") & "'"
+                            ' Covers the next N days from today's midnight. N = 3 gives
+                            ' col >= today AND col < today+4.
+                            sCurrentCritText = colName & ">= '" & Now.Date.ToString("yyyy/MM/dd") & "' AND " & colName & "< '" & Now.Date.AddDays(CType(c.Value, Integer) + 1).ToString("yyyy/MM/dd") & "'"
                         End If
 
                     Case Else
@@ -417,7 +417,7 @@ Partial Public Class usrViewGeneric
                                     sCurrentCritText = colName & " = '" & s1.Replace("'", "''") & "'"
 
                                 Case CType(7, FieldDataType), CType(8, FieldDataType), CType(9, FieldDataType)
-                                    sCurrentCritText = " convert(" & colName & ", 'System.String') = '%" & s1.Replace("'", "''") & "'"
+                                    sCurrentCritText = " convert(" & colName & ", 'System.String') like '%" & s1.Replace("'", "''") & "'"
                                 Case Else
                                     ' The leading % makes this an ends-with match.
                                     sCurrentCritText = colName & " like '%" & s1.Replace("'", "''") & "'"
@@ -430,7 +430,7 @@ Partial Public Class usrViewGeneric
                                     sCurrentCritText = colName & " = '" & s1.Replace("'", "''") & "'"
 
                                 Case CType(7, FieldDataType), CType(8, FieldDataType), CType(9, FieldDataType)
-                                    sCurrentCritText = " convert(" & colName & ", 'System.String') = '%" & s1.Replace("'", "''") & "%'"
+                                    sCurrentCritText = " convert(" & colName & ", 'System.String') like '%" & s1.Replace("'", "''") & "%'"
                                 Case Else
                                     ' A % on both sides makes this a contains match.
                                     sCurrentCritText = colName & " like '%" & s1.Replace("'", "''") & "%'"
@@ -443,7 +443,7 @@ Partial Public Class usrViewGeneric
                                     sCurrentCritText = colName & " <> '" & s1.Replace("'", "''") & "'"
 
                                 Case CType(7, FieldDataType), CType(8, FieldDataType), CType(9, FieldDataType)
-                                    sCurrentCritText = " convert(" & colName & ", 'System.String') <> '%" & s1.Replace("'", "''") & "%'"
+                                    sCurrentCritText = " convert(" & colName & ", 'System.String') not like '%" & s1.Replace("'", "''") & "%'"
                                 Case Else
                                     ' OR IS NULL keeps rows with no value, because NOT LIKE is
                                     ' never true for NULL.

@@ -52,10 +52,9 @@ Partial Public Class usrViewGeneric
                 If Not crit.Value Is Nothing Then sValue = crit.Value.ToString.Trim
                 If Not crit.Value2 Is Nothing Then sValue2 = crit.Value2.ToString.Trim
 
-                ' This check runs before the operator is looked at, so even the null tests (101
-                ' and 100), which never use the value, need a non-blank Value or the whole
-                ' expression is lost.
-                If sValue = String.Empty Then
+                ' The null tests (101 and 100) never use the value and pass this check; any other
+                ' criterion with a blank Value loses the whole expression.
+                If sValue = String.Empty AndAlso crit.Operator <> CType(100, OperatorEnum) AndAlso crit.Operator <> CType(101, OperatorEnum) Then
                     Return String.Empty
                 End If
 
@@ -120,7 +119,7 @@ Partial Public Class usrViewGeneric
                                 Case "TODAY"
                                     sCriteria = sField & " > '" & Now.Date.ToShortDateString & "'"
                                 Case Else
-                                    sCriteria = sField & " > '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
+                                    sCriteria = sField & " >= '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(10, OperatorEnum) Then
                             Select Case crit.Value.ToString.ToUpper
@@ -155,10 +154,10 @@ Partial Public Class usrViewGeneric
                                 Case "TODAY"
                                     sCriteria = sField & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
-                                    sCriteria = sField & " <= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
+                                    sCriteria = sField & " < '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(9, OperatorEnum) Then
-                            sCriteria = sField & "<= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "' AND " & sField & "> '" & DateTime.Parse(crit.Value2.ToString).ToShortDateString & "'"
+                            sCriteria = sField & ">= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "' AND " & sField & "< '" & DateTime.Parse(crit.Value2.ToString).AddDays(1).ToShortDateString & "'"
                         ElseIf crit.Operator = CType(101, OperatorEnum) Then
                             sCriteria = sField & " Is Null "
                         ElseIf crit.Operator = CType(100, OperatorEnum) Then
@@ -188,9 +187,9 @@ Partial Public Class usrViewGeneric
                             End Select
                         ElseIf crit.Operator = CType(12, OperatorEnum) Then
                             ' Value is a day count N reaching back from today through the end of
-                            ' today. With N = 7, the range is today minus 7 days up to tomorrow's
-                            ' midnight, which is 8 calendar days in all.
-                            sCriteria = sField & ">= '" & Now.Date.AddDays(CDbl(-crit.Value)).ToShortDateString & "' AND " & sField & "< '" & Now.Date.AddDays(1).ToShortDateString & "'"
+                            ' today. With N = 7, values before today minus 7 days or from tomorrow's
+                            ' midnight on are kept.
+                            sCriteria = "(" & sField & "< '" & Now.Date.AddDays(CDbl(-crit.Value)).ToShortDateString & "' OR " & sField & ">= '" & Now.Date.AddDays(1).ToShortDateString & "')"
                         ElseIf crit.Operator = CType(13, OperatorEnum) Then
                             ' Value is a day count N reaching forward. With N = 3, the range is
                             ' today's midnight up to, but not including, today plus 4 days, which

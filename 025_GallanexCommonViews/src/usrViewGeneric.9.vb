@@ -54,9 +54,9 @@ Partial Public Class usrViewGeneric
                     valueString2 = ctr.Value2.ToString.Trim
                 End If
                 ' A blank or whitespace Value on any one criterion makes the whole result empty,
-                ' and criteria already built are dropped. This applies even to IsNull and
-                ' IsNotNull, which never read the value.
-                If valueString = String.Empty Then Return String.Empty
+                ' and criteria already built are dropped. IsNull and IsNotNull, which never read
+                ' the value, pass this check.
+                If valueString = String.Empty AndAlso ctr.Operator <> ACT.Framework.Lookups.OperatorEnum.IsNull AndAlso ctr.Operator <> ACT.Framework.Lookups.OperatorEnum.IsNotNull Then Return String.Empty
 
                 'Added to support all tables/entities 
                 Dim strField As String = Nothing
@@ -166,7 +166,7 @@ Partial Public Class usrViewGeneric
                                 Case "TODAY"
                                     stroneCriteria = strName & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
-                                    stroneCriteria = strName & " <= '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
+                                    stroneCriteria = strName & " < '" & Date.Parse(ctr.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Before Then
                             Select Case ctr.Value.ToString.ToUpper
@@ -252,7 +252,7 @@ Partial Public Class usrViewGeneric
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
-                                    stroneCriteria = " convert(" + strName + ", 'System.String') = '%" + valueString.Replace("'", "''") + "'"
+                                    stroneCriteria = " convert(" + strName + ", 'System.String') like '%" + valueString.Replace("'", "''") + "'"
                                 Case Else
                                     stroneCriteria = strName + " like '%" + valueString.Replace("'", "''") + "'"
                             End Select
@@ -263,7 +263,7 @@ Partial Public Class usrViewGeneric
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
-                                    stroneCriteria = " convert(" + strName + ", 'System.String') = '%" + valueString.Replace("'", "''") + "%'"
+                                    stroneCriteria = " convert(" + strName + ", 'System.String') like '%" + valueString.Replace("'", "''") + "%'"
                                 Case Else
                                     stroneCriteria = strName + " like '%" + valueString.Replace("'", "''") + "%'"
                             End Select
@@ -274,7 +274,7 @@ Partial Public Class usrViewGeneric
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
-                                    stroneCriteria = " convert(" + strName + ", 'System.String') <> '%" + valueString.Replace("'", "''") + "%'"
+                                    stroneCriteria = " convert(" + strName + ", 'System.String') not like '%" + valueString.Replace("'", "''") + "%'"
                                 Case Else
                                     stroneCriteria = strName + " not like '%" + valueString.Replace("'", "''") + "%'"
                             End Select
