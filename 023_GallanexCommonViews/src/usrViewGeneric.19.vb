@@ -239,16 +239,15 @@ Partial Public Class usrViewGeneric
                                 Dim cIFilterCriteriaArray(0) As Act.Framework.IFilterCriteria
                                 cIFilterCriteriaArray(0) = New Act.Framework.FilterClause(cDateFilterCriteria)
                                 cHistoryList = HostFramework.Histories.GetHistories(cHistorySortCriteria, cIFilterCriteriaArray)
-                                ' The index comes from a second, identical query but is used on
-                                ' the first list. Both queries must return the same order, and the
-                                ' fixed CREATE_DATE sort is what keeps them aligned.
-                                cRowIndex = HostFramework.Histories.GetHistories(cHistorySortCriteria, cIFilterCriteriaArray).IndexOfKey(New Guid(cRow.DataRow(RecordGUIDColumnKey).ToString))
-                                Return cHistoryList.Item(cRowIndex)
+                                ' The index is taken from the date-window list itself, by the
+                                ' same DOCUMENT DOCUMENTSID column as above.
+                                cRowIndex = cHistoryList.IndexOfKey(New Guid(cRow.DataRow("DOCUMENT DOCUMENTSID").ToString))
+                                If cRowIndex > -1 Then Return cHistoryList.Item(cRowIndex)
                             End If
                         Catch ex As Exception
+                            Gallanex.Common.Utilities.LogError.Write(ex, "GetHistory")
                         End Try
-                        ' Any exception inside the lookup is swallowed without logging and ends
-                        ' here as Nothing.
+                        ' Any exception inside the lookup is logged and ends here as Nothing.
                         Return cHistory ' Return nothing as this is not in the collection
 
                     Else
@@ -336,17 +335,16 @@ Partial Public Class usrViewGeneric
                                 ' is ever searched. Only the date-window list is searched and kept
                                 ' in CurrentHistoryList.
                                 CurrentHistoryList = HostFramework.Histories.GetHistories(cHistorySortCriteria, cIFilterCriteriaArray)
-                                ' The index from this second query is applied to the first list.
-                                ' This relies on both returning the same CREATE_DATE order.
-                                cRowIndex = HostFramework.Histories.GetHistories(cHistorySortCriteria, cIFilterCriteriaArray).IndexOfKey(New Guid(cRow.DataRow(RecordGUIDColumnKey).ToString))
-                                Return CurrentHistoryList.Item(cRowIndex)
+                                ' The index is taken from the date-window list itself.
+                                cRowIndex = CurrentHistoryList.IndexOfKey(New Guid(cRow.DataRow(RecordGUIDColumnKey).ToString))
+                                If cRowIndex > -1 Then Return CurrentHistoryList.Item(cRowIndex)
                             End If
 
                         Catch ex As Exception
                             Dim cError As String = ""
+                            Gallanex.Common.Utilities.LogError.Write(ex, "GetHistory")
                         End Try
-                        ' Exceptions from the lookup are swallowed without logging and end here as
-                        ' Nothing.
+                        ' Exceptions from the lookup are logged and end here as Nothing.
                         Return cHistory ' Return nothing as this is not in the collection
 
                     Else
@@ -382,7 +380,7 @@ Partial Public Class usrViewGeneric
                     Return Gallanex.Common.Classes.Contacts.GetContactByGuid(HostFramework, CType(cRow.DataRow, System.Guid))
                 ElseIf TypeOf (cRow.DataRow) Is Integer Then
                     ' This is an ACT 6 record
-                    If CType(cRow.DataRow, Integer) - 1 > HostApplication.ApplicationState.CurrentContactList.Count Then Return Nothing
+                    If CType(cRow.DataRow, Integer) - 1 >= HostApplication.ApplicationState.CurrentContactList.Count Then Return Nothing
                     ' Integer rows are 1-based positions in the host's current contact list, so a
                     ' value of 1 maps to Item(0).
                     Return HostApplication.ApplicationState.CurrentContactList.Item(cRow.DataRow - 1)
@@ -438,7 +436,7 @@ Partial Public Class usrViewGeneric
                     Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, New Guid() {cRow.DataRow})
                 ElseIf TypeOf (cRow.DataRow) Is Integer Then
                     ' This is an ACT 6 record
-                    If CType(cRow.DataRow, Integer) - 1 > HostApplication.ApplicationState.CurrentContactList.Count Then Return Nothing
+                    If CType(cRow.DataRow, Integer) - 1 >= HostApplication.ApplicationState.CurrentContactList.Count Then Return Nothing
                     ' The same 1-based mapping as GetContact: a value of 1 wraps Item(0) as a
                     ' list.
                     Return HostFramework.Contacts.GetContactAsContactList(HostApplication.ApplicationState.CurrentContactList.Item(CType(cRow.DataRow, Integer) - 1))
@@ -496,7 +494,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next
 
-                    Dim cGuids(selectedCount) As Guid
+                    Dim cGuids(Math.Max(selectedCount - 1, 0)) As Guid
                     ' Handle a single row selection
                     If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
                         cGuids(0) = HostApplication.ApplicationState.CurrentContact.ID
@@ -524,7 +522,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next
 
-                    Dim cGuids(rowcount) As Guid
+                    Dim cGuids(rowcount - 1) As Guid
                     Dim mlbIndex As Integer = 0
                     For i As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
                         Dim LRow As Janus.Windows.GridEX.GridEXRow = usrGridExGeneric.GridEX.GetRow(i)

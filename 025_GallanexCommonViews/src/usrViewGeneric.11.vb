@@ -483,7 +483,7 @@ Partial Public Class usrViewGeneric
                         ' A Guid DataRow becomes a one-element ID array.
                         Return Gallanex.Common.Classes.Contacts.GetContactListByIDs(HostFramework, Nothing, New Guid() {cRow.DataRow})
                     ElseIf TypeOf cRow.DataRow Is Int32 Then
-                        If cRow.DataRow - 1 > HostApplication.ApplicationState.CurrentContactList.Count Then
+                        If cRow.DataRow - 1 >= HostApplication.ApplicationState.CurrentContactList.Count Then
                             Return Nothing
                         Else
                             ' This wraps the single contact at that 1-based position in a

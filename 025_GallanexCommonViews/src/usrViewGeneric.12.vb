@@ -183,7 +183,7 @@ Partial Public Class usrViewGeneric
 							cSelectedItem += 1
 						End If
 					Next
-					Dim iDs(cSelectedItem) As Guid
+					Dim iDs(cSelectedItem - 1) As Guid
 					For Each cRow As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
 						If cRow.GetRow.RowType = RowType.Record Then
 							' counter advances only on record rows, so IDs stay packed in row
@@ -205,7 +205,7 @@ Partial Public Class usrViewGeneric
 							End If
 						End With
 					Next
-					Dim iDs(aCount) As Guid
+					Dim iDs(aCount - 1) As Guid
 					Dim counter As Integer = 0
 					For i As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
 						Dim cRow As GridEXRow = Me.usrGridExGeneric.GridEX.GetRow(i)
@@ -299,7 +299,7 @@ Partial Public Class usrViewGeneric
 							cSelectedItem += 1
 						End If
 					Next
-					Dim iDs(cSelectedItem) As Guid
+					Dim iDs(cSelectedItem - 1) As Guid
 					For Each cRow As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
 						If cRow.GetRow.RowType = RowType.Record Then
 							iDs(counter) = GetCompany(cRow.GetRow).ID
@@ -317,7 +317,7 @@ Partial Public Class usrViewGeneric
 							End If
 						End With
 					Next
-					Dim iDs(aCount) As Guid
+					Dim iDs(aCount - 1) As Guid
 					Dim counter As Integer = 0
 					For i As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
 						Dim cRow As GridEXRow = Me.usrGridExGeneric.GridEX.GetRow(i)
@@ -351,7 +351,7 @@ Partial Public Class usrViewGeneric
 							cSelectedItem += 1
 						End If
 					Next
-					Dim iDs(cSelectedItem) As Guid
+					Dim iDs(cSelectedItem - 1) As Guid
 					For Each cRow As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
 						If cRow.GetRow.RowType = RowType.Record Then
 							iDs(counter) = GetContact(cRow.GetRow).ID
@@ -369,7 +369,7 @@ Partial Public Class usrViewGeneric
 							End If
 						End With
 					Next
-					Dim iDs(aCount) As Guid
+					Dim iDs(aCount - 1) As Guid
 					Dim counter As Integer = 0
 					For i As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
 						Dim cRow As GridEXRow = Me.usrGridExGeneric.GridEX.GetRow(i)

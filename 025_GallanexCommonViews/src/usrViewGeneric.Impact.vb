@@ -62,7 +62,7 @@ Partial Public Class usrViewGeneric
         For Each S As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
           If S.GetRow.RowType = RowType.Record Then i += 1
         Next
-        Dim G() As Guid = New Guid(i) {}
+        Dim G() As Guid = New Guid(i - 1) {}
         Dim iRow As Integer = 0
         For Each S As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
           If S.GetRow.RowType = RowType.Record Then
