@@ -37,12 +37,12 @@ Partial Public Class usrViewGeneric
                         Return Classes.Companies.GetCompanyByGuid(Me.HostFramework, CType(cRow.DataRow, Guid))
                     ElseIf TypeOf cRow.DataRow Is Integer Then
                         ' For an integer row in the Contacts or Opportunities tables, the company
-                        ' comes from the current selection rather than from the position.
+                        ' comes from the row's own contact or opportunity rather than the company list.
                         Select Case Me.HostTableName
                             Case Classes.ACTData.ACTTableName.Contacts
-                                Return Classes.Companies.GetCompanyByGuid(Me.HostFramework, Me.GetContact(Me.usrGridExGeneric.GridEX.SelectedItems(0).GetRow).CompanyID)
+                                Return Classes.Companies.GetCompanyByGuid(Me.HostFramework, Me.GetContact(cRow).CompanyID)
                             Case Classes.ACTData.ACTTableName.Opportunities
-                                Return GetOpportunitySelected.GetCompanies(Nothing)(0)
+                                Return Me.GetOpportunity(cRow).GetCompanies(Nothing)(0)
                             Case Else
                                 ' The integer is 1-based, so DataRow 3 reads Item(2). It only
                                 ' matches while CurrentCompanyList keeps the order the grid was
@@ -135,8 +135,8 @@ Partial Public Class usrViewGeneric
                     Next dr
 
                     ' In Visual Basic the number in New Guid(n) {} is the upper bound, not the
-                    ' length. Three record rows give indexes 0 through 3.
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    ' length. Three record rows give indexes 0 through 2.
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     ' The counter is reset here so it serves as the write index for the second
                     ' pass.
@@ -166,7 +166,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next tIndex
 
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     tCounter = 0
 
@@ -285,7 +285,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next dr
 
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     tCounter = 0
 
@@ -309,7 +309,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next tIndex
 
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     tCounter = 0
 
@@ -438,7 +438,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next dr
 
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     tCounter = 0
 
@@ -464,7 +464,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next tIndex
 
-                    Dim tIDList As Guid() = New Guid(tCounter) {}
+                    Dim tIDList As Guid() = New Guid(tCounter - 1) {}
 
                     tCounter = 0
 
