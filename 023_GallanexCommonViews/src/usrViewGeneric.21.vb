@@ -67,16 +67,17 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					' A VB array bound is the upper index, so this array has lInt_Count + 1 slots.
-					' With 3 record rows the indexes run 0 to 3, and any slot not filled stays
-					' Guid.Empty.
-					Dim lGuid_SelectedOpportunites(lInt_Count) As Guid
+					' A VB array bound is the upper index, so this array has lInt_Count slots.
+					' With 3 record rows the indexes run 0 to 2.
+					Dim lGuid_SelectedOpportunites(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 
 					For Each oGridItem As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
-						lGuid_SelectedOpportunites(lInt_Pos) = GetOpportunity(oGridItem.GetRow).ID
-						lInt_Pos += 1
+						If oGridItem.GetRow.RowType = RowType.Record Then
+							lGuid_SelectedOpportunites(lInt_Pos) = GetOpportunity(oGridItem.GetRow).ID
+							lInt_Pos += 1
+						End If
 					Next
 
 					GetOpportunityListSelected = GetOpportunityListByIDs(Me.HostFramework, Nothing, lGuid_SelectedOpportunites)
@@ -93,13 +94,13 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					Dim lGuid_Opportunites(lInt_Count) As Guid
+					Dim lGuid_Opportunites(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 					For lInt_Looper As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
 						Dim lRow As GridEXRow = Me.usrGridExGeneric.GridEX.GetRow(lInt_Looper)
 						If lRow.RowType = RowType.Record Then
-							lGuid_Opportunites(lInt_Pos) = GetCompany(lRow).ID
+							lGuid_Opportunites(lInt_Pos) = GetOpportunity(lRow).ID
 							lInt_Pos += 1
 						End If
 					Next
@@ -250,13 +251,18 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					Dim lGuid_SelectedOpportunites(lInt_Count) As Guid
+					Dim lGuid_SelectedOpportunites(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 
 					For Each oGridItem As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
-						lGuid_SelectedOpportunites(lInt_Pos) = GetActivity(oGridItem.GetRow).ActivityId
-						lInt_Pos += 1
+						If oGridItem.GetRow.RowType = RowType.Record Then
+							Dim oActivity As Activity = GetActivity(oGridItem.GetRow)
+							If Not oActivity Is Nothing Then
+								lGuid_SelectedOpportunites(lInt_Pos) = oActivity.ActivityId
+							End If
+							lInt_Pos += 1
+						End If
 					Next
 
 					Return Activities.GetActivityListByGuids(Me.HostFramework, lGuid_SelectedOpportunites, True)
@@ -271,7 +277,7 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					Dim lGuid_Opportunites(lInt_Count) As Guid
+					Dim lGuid_Opportunites(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 					For lInt_Looper As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
@@ -423,8 +429,11 @@ Partial Public Class usrViewGeneric
 					' The index in EntityList is used as the grid row position, so the grid rows
 					' must be in the same order as EntityList.
 					Me.usrGridExGeneric.GridEX.Row = Me.EntityList.IndexOfKey(Guid)
+					If EnsureVisible = True Then
+						Me.usrGridExGeneric.GridEX.EnsureVisible()
+					End If
+					Return True
 				End If
-				Me.usrGridExGeneric.GridEX.EnsureVisible()
 
 			Else
 				If Not Me.usrGridExGeneric.GridEX.RootTable.Columns(Me.RecordGUIDColumnKey) Is Nothing Then
@@ -485,7 +494,7 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					Dim lGuid_Selected(lInt_Count) As Guid
+					Dim lGuid_Selected(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 					For Each oGridItem As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
@@ -515,7 +524,7 @@ Partial Public Class usrViewGeneric
 						End If
 					Next
 
-					Dim lGuid_Entities(lInt_Count) As Guid
+					Dim lGuid_Entities(lInt_Count - 1) As Guid
 
 					Dim lInt_Pos As Integer = 0
 					For lInt_Looper As Integer = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1

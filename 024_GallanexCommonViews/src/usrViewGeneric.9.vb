@@ -167,8 +167,7 @@ Partial Public Class usrViewGeneric
             Dim nItems As Integer = usrGridExGeneric.GridEX.SelectedItems.Count
 
             ' A VB array bound is the highest index, so this array has SelectedItems.Count + 1
-            ' slots. Slots beyond the last resolved record keep their default value and are still
-            ' passed to the lookup.
+            ' slots. It is cut to the resolved records before the lookup.
             Dim arGuids(usrGridExGeneric.GridEX.SelectedItems.Count) As Guid
             For Each c As Janus.Windows.GridEX.GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
                 ' Only record rows are taken, so group headers and total rows in the selection are
@@ -181,6 +180,7 @@ Partial Public Class usrViewGeneric
                     End If
                 End If
             Next
+            ReDim Preserve arGuids(i - 1)
 
             ' Any exception is logged and the method returns Nothing. Callers must handle Nothing
             ' as well as an empty list.

@@ -59,11 +59,13 @@ Partial Public Class usrViewGeneric
                         If CountItem.GetRow().RowType = RowType.Record Then SelectedCount += 1
                     Next
 
-                    ReDim SelectedIDs(SelectedCount)
+                    ReDim SelectedIDs(SelectedCount - 1)
                     SelectedIndex = 0
                     For Each FillItem In Me.usrGridExGeneric.GridEX.SelectedItems
-                        SelectedIDs(SelectedIndex) = GetOpportunity(FillItem.GetRow()).ID
-                        SelectedIndex += 1
+                        If FillItem.GetRow().RowType = RowType.Record Then
+                            SelectedIDs(SelectedIndex) = GetOpportunity(FillItem.GetRow()).ID
+                            SelectedIndex += 1
+                        End If
                     Next
 
                     Return Classes.Opportunities.GetOpportunityListByIDs(HostFramework, Nothing, SelectedIDs)
@@ -77,7 +79,7 @@ Partial Public Class usrViewGeneric
                     If oRow.RowType = RowType.Record Then RowCount += 1
                 Next
 
-                ReDim RowIDs(RowCount)
+                ReDim RowIDs(RowCount - 1)
                 RowIndex = 0
                 For FillRow = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
                     oRow = Me.usrGridExGeneric.GridEX.GetRow(FillRow)
@@ -211,11 +213,14 @@ Partial Public Class usrViewGeneric
                         If CountItem.GetRow().RowType = RowType.Record Then SelectedCount += 1
                     Next
 
-                    ReDim SelectedIDs(SelectedCount)
+                    ReDim SelectedIDs(SelectedCount - 1)
                     SelectedIndex = 0
                     For Each FillItem In Me.usrGridExGeneric.GridEX.SelectedItems
-                        SelectedIDs(SelectedIndex) = GetActivity(FillItem.GetRow()).ActivityId
-                        SelectedIndex += 1
+                        If FillItem.GetRow().RowType = RowType.Record Then
+                            Dim oActivity As Activity = GetActivity(FillItem.GetRow())
+                            If oActivity IsNot Nothing Then SelectedIDs(SelectedIndex) = oActivity.ActivityId
+                            SelectedIndex += 1
+                        End If
                     Next
 
                     Return Classes.Activities.GetActivityListByGuids(HostFramework, SelectedIDs, False)
@@ -227,7 +232,7 @@ Partial Public Class usrViewGeneric
                     If oRow.RowType = RowType.Record Then RowCount += 1
                 Next
 
-                ReDim RowIDs(RowCount)
+                ReDim RowIDs(RowCount - 1)
                 RowIndex = 0
                 For FillRow = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
                     oRow = Me.usrGridExGeneric.GridEX.GetRow(FillRow)
@@ -350,10 +355,13 @@ Partial Public Class usrViewGeneric
     Public Function SetCustomEntityDataRowByID(ByVal Guid As System.Guid, ByVal EnsureVisible As Boolean) As Boolean
         Try
             ' In virtual mode the grid rows follow EntityList order, so the key's index in the
-            ' list is also the row index. EnsureVisible is applied here regardless of the flag.
+            ' list is also the row index.
             If VirtualMode Then
-                If EntityList.IndexOfKey(Guid) <> -1 Then Me.usrGridExGeneric.GridEX.Row = EntityList.IndexOfKey(Guid)
-                Me.usrGridExGeneric.GridEX.EnsureVisible()
+                If EntityList.IndexOfKey(Guid) <> -1 Then
+                    Me.usrGridExGeneric.GridEX.Row = EntityList.IndexOfKey(Guid)
+                    If EnsureVisible Then Me.usrGridExGeneric.GridEX.EnsureVisible()
+                    Return True
+                End If
             ElseIf Me.usrGridExGeneric.GridEX.RootTable.Columns(RecordGUIDColumnKey) IsNot Nothing Then
                 If Me.usrGridExGeneric.GridEX.Find(Me.usrGridExGeneric.GridEX.RootTable.Columns(RecordGUIDColumnKey), ConditionOperator.Equal, Guid, -1, 1) Then
                     If EnsureVisible Then Me.usrGridExGeneric.GridEX.EnsureVisible()
@@ -409,7 +417,7 @@ Partial Public Class usrViewGeneric
                         If CountItem.GetRow().RowType = RowType.Record Then SelectedCount += 1
                     Next
 
-                    ReDim SelectedIDs(SelectedCount)
+                    ReDim SelectedIDs(SelectedCount - 1)
                     SelectedIndex = 0
                     For Each FillItem In Me.usrGridExGeneric.GridEX.SelectedItems
                         If FillItem.GetRow().RowType = RowType.Record Then
@@ -427,7 +435,7 @@ Partial Public Class usrViewGeneric
                     If oRow.RowType = RowType.Record Then RowCount += 1
                 Next
 
-                ReDim RowIDs(RowCount)
+                ReDim RowIDs(RowCount - 1)
                 RowIndex = 0
                 For FillRow = 0 To Me.usrGridExGeneric.GridEX.RowCount - 1
                     oRow = Me.usrGridExGeneric.GridEX.GetRow(FillRow)
