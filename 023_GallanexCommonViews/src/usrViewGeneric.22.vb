@@ -436,7 +436,7 @@ Partial Public Class usrViewGeneric
 
   Private ReadOnly Property EntityManagerRelations As CustomSubEntityManager(Of CustomSubEntityGallanex)
     Get
-      If _EntityManagerRelation IsNot Nothing Then
+      If GALLANEX_RELATION_ENTITY_NAME IsNot Nothing Then
         If _EntityManagerRelation Is Nothing Then _EntityManagerRelation = CustomSubEntity.GetEntityManager(Me.HostFramework, GALLANEX_RELATION_ENTITY_NAME)
         Return _EntityManagerRelation
       Else
@@ -601,9 +601,9 @@ Partial Public Class usrViewGeneric
   Public Sub AddPopupMenuItem(ByVal sKey As String, ByVal sText As String, ByVal ico As Icon)
     Try
       Dim bAddButton As Boolean = True
-      ' Every manager item is cast to BarButtonItem while scanning, so the scan assumes the
-      ' collection holds only that type. A failed cast is caught and logged, and nothing is added.
-      For Each mnuBarItem As Global.DevExpress.XtraBars.BarButtonItem In BarManager.Items
+      ' Every manager item is read as a BarItem while scanning, so items of any kind are compared
+      ' by Name.
+      For Each mnuBarItem As Global.DevExpress.XtraBars.BarItem In BarManager.Items
         If mnuBarItem.Name = sKey Then
           bAddButton = False
         End If
@@ -641,6 +641,10 @@ Partial Public Class usrViewGeneric
         uiToolbarItemV8.Caption = sText
         uiToolbarItemV8.Alignment = DevExpress.XtraBars.BarItemLinkAlignment.Left
         uiToolbarItemV8.PaintStyle = DevExpress.XtraBars.BarItemPaintStyle.CaptionGlyph
+        If ico IsNot Nothing Then
+          uiToolbarItemV8.Glyph = ico.ToBitmap
+          uiToolbarItemV8.LargeGlyph = ico.ToBitmap
+        End If
 
         uiToolbarV8.AddItem(uiToolbarItemV8)
 
@@ -668,6 +672,8 @@ Partial Public Class usrViewGeneric
         End If
       Next
       If bAddButton = True Then
+        BarAndDockingController1.BeginUpdate()
+        uiToolbarV8.BeginUpdate()
         Dim uiToolbarItemV8 = New Global.DevExpress.XtraBars.BarSubItem
         uiToolbarItemV8.Name = sKey
         uiToolbarItemV8.Caption = sText
