@@ -51,6 +51,8 @@ Partial Public Class usrViewGeneric
                 End If
             Next
             If bAdd Then
+                BarAndDockingController1.BeginUpdate()
+                uiToolbarV8.BeginUpdate()
 
                 Dim bsi As New BarSubItem
                 bsi.Name = sKey
@@ -220,6 +222,7 @@ Partial Public Class usrViewGeneric
                         Using fs As FileStream = New FileStream(_nCustomIconPath, FileMode.Open)
                             If fs.Length > 0 Then
                                 Me.imgMenu_v17.Images.Add(EntityName & "_CustomIcon", System.Drawing.Image.FromStream(fs))
+                                fs.Position = 0
                                 Me.imgMenu_v17.Images.Add(EntityName & "_CustomIconList", System.Drawing.Image.FromStream(fs))
                             End If
                         End Using
