@@ -218,12 +218,12 @@ Partial Public Class usrViewGeneric
                     Dim BreakOutterLoop As Boolean = False
 
                     If cFilterCondition.Conditions.Count > 0 Then
-                        ' Only direct children are visited. A child whose Value1 is Nothing is
-                        ' skipped and leaves its slot Nothing, as does any condition that
+                        ' Only direct children are visited. A child whose Value1 is Nothing and
+                        ' that is not a null test is skipped and leaves its slot Nothing, as does any condition that
                         ' ConvertFilterPanelToACT cannot map.
                         For Each c As IJanusCondition In cFilterCondition.Conditions
 
-                            If c.Value1 IsNot Nothing Then
+                            If c.Value1 IsNot Nothing OrElse c.ConditionOperator = Janus.Data.ConditionOperator.IsNull OrElse c.ConditionOperator = Janus.Data.ConditionOperator.NotIsNull Then
                                 CriteriasClauses(Index) = ConvertFilterPanelToACT(c)
                                 Index += 1
                             End If
@@ -381,9 +381,10 @@ Partial Public Class usrViewGeneric
                 System.Threading.Thread.Sleep(1000)
                 RefreshList()
             End If
-            AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "ChangeLayoutInGridEx")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
@@ -418,9 +419,10 @@ Partial Public Class usrViewGeneric
                 System.Threading.Thread.Sleep(1000)
                 RefreshList()
             End If
-            AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "ChangeLayoutInGridEx")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
