@@ -24,6 +24,14 @@ Partial Public Class usrViewGeneric
 
 #Region " Handlers "
 
+    ' One delegate of each kind, so that RemoveHandler detaches the refresh that AddHandler attached.
+    Private ActivityChangeRefresh As Act.Framework.Activities.ActivityManager.ActivityChangeDelegate = Sub() RefreshList()
+    Private ActivityClearRefresh As Act.Framework.Activities.ActivityManager.ClearActivityDelegate = Sub() RefreshList()
+    Private ActivityDeleteRefresh As Act.Framework.Activities.ActivityManager.ActivityDeleteDelegate = Sub() RefreshList()
+    Private BatchInsertRefresh As Act.Framework.Activities.ActivityManager.BatchActivityInsertDelegate = Sub() RefreshList()
+    Private BatchDeleteRefresh As Act.Framework.Activities.ActivityManager.BatchActivityDeleteDelegate = Sub() RefreshList()
+    Private BatchRescheduleRefresh As Act.Framework.Activities.ActivityManager.BatchActivityRescheduleDelegate = Sub() RefreshList()
+
     ''' <summary>
     ''' Subscribes this view to host events for its host type, view mode, tab mode and table. It
     ''' does nothing unless HostApplicationType is I_ActApplications. It first clears its own
@@ -232,23 +240,14 @@ Partial Public Class usrViewGeneric
                             End If
 
                             If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.I_Activites Then
-                                RemoveHandler HostFramework.Activities.CreateActivityComplete, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.UpdateActivityComplete, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.DeleteActivityComplete, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.ActivityCleared, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.ActivityUncleared, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.BatchActivityInsertComplete, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.BatchActivityDeleteComplete, (Sub() RefreshList())
-                                RemoveHandler HostFramework.Activities.BatchRescheduleComplete, (Sub() RefreshList())
-
-                                AddHandler HostFramework.Activities.CreateActivityComplete, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.UpdateActivityComplete, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.DeleteActivityComplete, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.ActivityCleared, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.ActivityUncleared, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.BatchActivityInsertComplete, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.BatchActivityDeleteComplete, (Sub() RefreshList())
-                                AddHandler HostFramework.Activities.BatchRescheduleComplete, (Sub() RefreshList())
+                                AddHandler HostFramework.Activities.CreateActivityComplete, ActivityChangeRefresh
+                                AddHandler HostFramework.Activities.UpdateActivityComplete, ActivityChangeRefresh
+                                AddHandler HostFramework.Activities.DeleteActivityComplete, ActivityDeleteRefresh
+                                AddHandler HostFramework.Activities.ActivityCleared, ActivityClearRefresh
+                                AddHandler HostFramework.Activities.ActivityUncleared, ActivityClearRefresh
+                                AddHandler HostFramework.Activities.BatchActivityInsertComplete, BatchInsertRefresh
+                                AddHandler HostFramework.Activities.BatchActivityDeleteComplete, BatchDeleteRefresh
+                                AddHandler HostFramework.Activities.BatchRescheduleComplete, BatchRescheduleRefresh
 
 
                             End If
@@ -400,6 +399,26 @@ Partial Public Class usrViewGeneric
 
                         End If
 
+                        If EntityTabMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.I_Companies Then
+
+                            Dim tabs As TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", CType(HostApplication.CurrentView, Control))
+
+                            If tabs IsNot Nothing Then
+                                RemoveHandler tabs.SelectedIndexChanged, RefreshCompanyTabControl
+                            End If
+
+                        End If
+
+                        If EntityTabMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.I_Groups Then
+
+                            Dim tabs As TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", CType(HostApplication.CurrentView, Control))
+
+                            If tabs IsNot Nothing Then
+                                RemoveHandler tabs.SelectedIndexChanged, RefreshGroupTabControl
+                            End If
+
+                        End If
+
                         If EntityTabMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.I_Opportunities Then
 
                             Dim tabs As TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", CType(HostApplication.CurrentView, Control))
@@ -460,6 +479,9 @@ Partial Public Class usrViewGeneric
                                 Case Gallanex.Common.Classes.ACTData.ACTTableName.I_Activites
                                     RemoveHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Activities_EventAfterDelete
 
+                                Case Gallanex.Common.Classes.ACTData.ACTTableName.I_CustomList
+                                    RemoveHandler HostApplication.CurrentContactListChanged, RefreshContactCustomListEventHandler
+
                                 Case Else
                             End Select
 
@@ -510,6 +532,17 @@ Partial Public Class usrViewGeneric
 
                             If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.I_HistoryImpacts Then
                                 RemoveHandler HostFramework.Histories.CreateHistoryComplete, AddressOf CreateHistoryComplete
+                            End If
+
+                            If HostTableName = Gallanex.Common.Classes.ACTData.ACTTableName.I_Activites Then
+                                RemoveHandler HostFramework.Activities.CreateActivityComplete, ActivityChangeRefresh
+                                RemoveHandler HostFramework.Activities.UpdateActivityComplete, ActivityChangeRefresh
+                                RemoveHandler HostFramework.Activities.DeleteActivityComplete, ActivityDeleteRefresh
+                                RemoveHandler HostFramework.Activities.ActivityCleared, ActivityClearRefresh
+                                RemoveHandler HostFramework.Activities.ActivityUncleared, ActivityClearRefresh
+                                RemoveHandler HostFramework.Activities.BatchActivityInsertComplete, BatchInsertRefresh
+                                RemoveHandler HostFramework.Activities.BatchActivityDeleteComplete, BatchDeleteRefresh
+                                RemoveHandler HostFramework.Activities.BatchRescheduleComplete, BatchRescheduleRefresh
                             End If
 
                         Case Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.I_WorkBench
