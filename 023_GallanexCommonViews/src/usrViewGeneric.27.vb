@@ -115,7 +115,7 @@ Partial Public Class usrViewGeneric
 				Case "Act.UI.IOpportunityDetailView"
 					If HostTableName = ACTData.ACTTableName.Opportunity Then
 						If CType(ACTAPPFunctions.FindControl("Tabs", HostApplication.CurrentView), TabControl).SelectedTab IsNot Nothing Then
-							If EntityTabMode = GallanexEnumorators.EntityTabMode.Contact Then
+							If EntityTabMode = GallanexEnumorators.EntityTabMode.Opportunity Then
 								If CType(ACTAPPFunctions.FindControl("Tabs", HostApplication.CurrentView), TabControl).SelectedTab.Text.ToUpper.StartsWith(EntityDisplayName.ToUpper) Then
 									RefreshList()
 								End If
