@@ -418,7 +418,7 @@ Partial Public Class usrViewGeneric
                             End Select
                         Else
                             ' NOTE If the list is empty then load all the opportunities first
-                            If HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
+                            If HostApplication.ApplicationState.CurrentOpportunities IsNot Nothing AndAlso HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
                                 Dim SortCriteria(0) As SortCriteria
                                 ' NameSort is set only when the opportunity name descriptor is
                                 ' known.

@@ -156,7 +156,7 @@ Partial Public Class usrViewGeneric
                             ' With no current opportunities, the list is first sorted by
                             ' "Opportunity name" and then all opportunities are looked up, so the
                             ' positions below follow name order.
-                            If HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
+                            If HostApplication.ApplicationState.CurrentOpportunities IsNot Nothing AndAlso HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
                                 Dim oppSortPropertyDescriptor2 As PropertyDescriptor = _
                                            Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, "Opportunity name")
                                 Dim oppSortDictionary2 As New SortCriteria(oppSortPropertyDescriptor2, ListSortDirection.Ascending)
