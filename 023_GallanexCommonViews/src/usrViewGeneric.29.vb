@@ -91,6 +91,11 @@ Partial Public Class usrViewGeneric
                                 Case "Contact and Company"
                                     If ("COMPANY" & "_" & EntityName.Replace(" ", "")).Length > 27 Then
                                         ParentFKField = " (CONVERT([CHAR](36),[" & ("COMPANY" & "_" & EntityName.Replace(" ", "")).Substring(0, 27) & "].[COMPANYID]) = '" + CompanyGuid + "')"
+                                        If (EntityTabMode.ToString.ToUpper & "_" & EntityName.Replace(" ", "")).Length > 27 Then
+                                            ParentFKField += " OR  (CONVERT([CHAR](36),[" & (EntityTabMode.ToString.ToUpper & "_" & EntityName.Replace(" ", "")).Substring(0, 27) & "].[" & EntityTabMode.ToString.ToUpper & "ID]) = '" + ContactGuid + "')"
+                                        Else
+                                            ParentFKField += " OR  (CONVERT([CHAR](36),[" & EntityTabMode.ToString.ToUpper & "_" & EntityName.Replace(" ", "") & "].[" & EntityTabMode.ToString.ToUpper & "ID]) = '" + ContactGuid + "')"
+                                        End If
                                     Else
                                         ParentFKField = " (CONVERT([CHAR](36),[" & "COMPANY_" & EntityName.Replace(" ", "") & "].[COMPANYID]) = '" + CompanyGuid + "')"
                                         ParentFKField += " OR  (CONVERT([CHAR](36),[" & EntityTabMode.ToString.ToUpper & "_" & EntityName.Replace(" ", "") & "].[" & EntityTabMode.ToString.ToUpper & "ID]) = '" + ContactGuid + "')"
@@ -156,7 +161,7 @@ Partial Public Class usrViewGeneric
 
                                             oDSEntitySubItems = GetCustomDataSetUnified(pSQLWhereTabContex & IIf(pSQLWhereTabContex.Length = 0, "", " and ") & ParentFKField)
 
-                                            Dim frmProgress As New frmProgressBar
+                                            Using frmProgress As New frmProgressBar
                                             frmProgress.Text = "Filtering on attached contacts"
                                             Dim CanShowProgressFiltering = False
                                             If oDSEntitySubItems.Tables(0).Rows.Count > 100 Then
@@ -187,7 +192,7 @@ Partial Public Class usrViewGeneric
                                                 If frmProgress.CancelRequested Then Exit For
                                             Next
                                             frmProgress.Hide()
-                                            frmProgress = Nothing
+                                            End Using
                                         End If
                                     End If
                             End Select
@@ -250,8 +255,10 @@ Partial Public Class usrViewGeneric
                             If EntityTabMode = GallanexEnumorators.EntityTabMode.PARENT_TAB_CONTEXT And HostTableName = ACTTableName.HISTORY Then UIFilterIsInRowMode = False
                             If UIFilterIsInRowMode Then
                                 pSQLWhereTabContex = Me.SQLWhereStringfromUI(ConvertFilterRowToString(usrGridExGeneric.GridEX))
+                                pSQLWhereTabContex &= IIf(pSQLWhereTabContex.Length = 0, "", " and ") & ParentFKField
                             ElseIf UIFilterIsInTopPanelMode Then
                                 pSQLWhereTabContex = Me.SQLWhereStringfromUI(ConvertFilterConditionToString(FilterEditorJanus.FilterCondition, True))
+                                pSQLWhereTabContex &= IIf(pSQLWhereTabContex.Length = 0, "", " and ") & ParentFKField
                             End If
                             Select Case HostTableName
                                 Case ACTTableName.ACTIVITY
