@@ -318,12 +318,13 @@ Partial Public Class usrViewGeneric
                     For Each sortcriteria As Act.Shared.Collections.SortCriteria In EntitySortCriteria
                         ' For opportunities, sort fields from the opportunity table or from
                         ' VWT_OPPORTUNITY_ tables are accepted. A field from any other table
-                        ' clears _VirtualMode, but the loop goes on to the next criterion.
+                        ' turns virtual mode off.
                         If HostTableName.ToString = "TBL_OPPORTUNITY" Then
                             If CType(sortcriteria.Property, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).TableName = HostTableName.ToString Then
                             ElseIf CType(sortcriteria.Property, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).TableName.StartsWith("VWT_OPPORTUNITY_") Then
                             Else
                                 _VirtualMode = False
+                                Return False
                             End If
                         Else
                             ' The descriptor type is tested so that the right TableName can be
@@ -404,7 +405,9 @@ Partial Public Class usrViewGeneric
                 End If
                 If usrGridExGeneric.GridEX.FilterMode = FilterMode.Automatic Then
                     ' GetValue below reads from the grid's current row, so the row position is set
-                    ' before the filter cells are read. This also moves the user's current row.
+                    ' before the filter cells are read. The user's current row is put back afterwards.
+                    Dim savedRow As Integer = usrGridExGeneric.GridEX.Row
+                    Try
                     usrGridExGeneric.GridEX.Row = -2
                     For Each gridcell As GridEXCell In usrGridExGeneric.GridEX.FilterRow.Cells
                         If gridcell.Column.Visible Then
@@ -424,6 +427,9 @@ Partial Public Class usrViewGeneric
                             End If
                         End If
                     Next
+                    Finally
+                        usrGridExGeneric.GridEX.Row = savedRow
+                    End Try
                 End If
             End If
 
@@ -581,14 +587,15 @@ Partial Public Class usrViewGeneric
 
     ''' <summary>
     ''' If the file does not exist, the current dataset is kept and returned unchanged. If it
-    ''' exists, a new dataset read from the XML replaces it. If reading fails, the new, partly
-    ''' filled dataset is already held and Nothing is returned.
+    ''' exists, a new dataset read from the XML replaces it. If reading fails, the current
+    ''' dataset is kept and Nothing is returned.
     ''' </summary>
     Public Function SetDataSet(ByVal FileNameandPath As String) As System.Data.DataSet
         Try
             If File.Exists(FileNameandPath) Then
-                oDSEntitySubItems = New System.Data.DataSet
-                oDSEntitySubItems.ReadXml(FileNameandPath)
+                Dim newDataSet As New System.Data.DataSet
+                newDataSet.ReadXml(FileNameandPath)
+                oDSEntitySubItems = newDataSet
             End If
             Return oDSEntitySubItems
         Catch ex As Exception
