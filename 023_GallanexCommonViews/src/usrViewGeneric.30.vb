@@ -191,9 +191,10 @@ Partial Public Class usrViewGeneric
 							" FULL JOIN OPPORTUNITY ON OPPORTUNITY_PRODUCTSERVICE.OPPORTUNITYID = OPPORTUNITY.OPPORTUNITYID"
 						Else
 							If Me.HostTableName = ACTTableName.ContactTable Then
-								SQLCurrentFrom = SQLCurrentFrom & "   LEFT JOIN CONTACT_OPPORTUNITY ON CONTACT.CONTACTID = CONTACT_OPPORTUNITY.CONTACTID " & _
-								"   INNER JOIN OPPORTUNITY ON CONTACT_OPPORTUNITY.CONTACTID = OPPORTUNITY.Contactid  "
-							ElseIf Me.HostTableName = ACTTableName.OpportunityTable Then
+								SQLCurrentFrom = SQLCurrentFrom & "   FULL JOIN OPPORTUNITY_" & tFilterOpportunityLinkTable & " ON OPPORTUNITY_" & tFilterOpportunityLinkTable & "." & fn & "ID = " & fs & "." & fn & "ID " & _
+								"   FULL JOIN OPPORTUNITY ON OPPORTUNITY.Opportunityid = OPPORTUNITY_" & tFilterOpportunityLinkTable & ".OPPORTUNITYID " & _
+								"   LEFT JOIN CONTACT_OPPORTUNITY ON OPPORTUNITY.OPPORTUNITYID = CONTACT_OPPORTUNITY.OPPORTUNITYID "
+							Else
 								SQLCurrentFrom = SQLCurrentFrom & "   FULL JOIN OPPORTUNITY_" & tFilterOpportunityLinkTable & " ON OPPORTUNITY_" & tFilterOpportunityLinkTable & "." & fn & "ID = " & fs & "." & fn & "ID " & _
 											  "  FULL JOIN OPPORTUNITY ON OPPORTUNITY.Opportunityid = OPPORTUNITY_" & tFilterOpportunityLinkTable & ".OPPORTUNITYID "
 							End If
