@@ -603,6 +603,7 @@ Partial Public Class usrViewGeneric
 
                         Dim msg As Data.frmErrorOLEDB = New Data.frmErrorOLEDB(Me.HostFramework, ex, Me.SQLCurrentFrom, Me.HostFramework.CurrentDatabase)
                         Dim result As DialogResult = msg.ShowDialog()
+                        msg.Dispose()
                     End If
 
                 End If

@@ -229,6 +229,7 @@ Partial Public Class usrViewGeneric
 
                     Dim frm As New frmErrorOLEDB(HostFramework, ex, FullSQL, HostFramework.CurrentDatabase)
                     Dim frmReturn As DialogResult = frm.ShowDialog
+                    frm.Dispose()
                     ' OK ends here, Yes opens a support e-mail and Retry runs the diagnostics. Any
                     ' other result does nothing further.
                     If frmReturn = Windows.Forms.DialogResult.OK Then
