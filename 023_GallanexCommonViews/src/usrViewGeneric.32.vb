@@ -121,9 +121,10 @@ Partial Public Class usrViewGeneric
                                     If isGroupby Then
                                         lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager)
                                     Else
-                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager) & " AS [" & lChartSeries.ArgumentDataMember & "]"
+                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager)
+                                        If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lChartSeries.ArgumentDataMember & "]"
                                     End If
-                                    If lsqlColumn IsNot String.Empty Then
+                                    If lsqlColumn <> String.Empty Then
                                         ' Duplicates are found by substring search over the
                                         ' whole list built so far, not by column. In SELECT
                                         ' mode a chart argument d for "COMPANY Name" appends
@@ -147,9 +148,10 @@ Partial Public Class usrViewGeneric
                                     If isGroupby Then
                                         lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager)
                                     Else
-                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager) & " AS [" & lValueDataMember & "]"
+                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager)
+                                        If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lValueDataMember & "]"
                                     End If
-                                    If lsqlColumn IsNot String.Empty Then
+                                    If lsqlColumn <> String.Empty Then
                                         If Not lsqlselectgroupbystring.ToUpper.Contains(lsqlColumn.ToUpper) Then
                                             lsqlselectgroupbystring &= "," & lsqlColumn
                                         End If
@@ -174,9 +176,10 @@ Partial Public Class usrViewGeneric
                                         If isGroupby Then
                                             lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager)
                                         Else
-                                            lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager) & " AS [" & lfieldname & "]"
+                                            lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager)
+                                            If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lfieldname & "]"
                                         End If
-                                        If lsqlColumn IsNot String.Empty Then
+                                        If lsqlColumn <> String.Empty Then
                                             If Not lsqlselectgroupbystring.ToUpper.Contains(lsqlColumn.ToUpper) Then
                                                 lsqlselectgroupbystring &= "," & lsqlColumn
                                             End If
@@ -323,9 +326,9 @@ Partial Public Class usrViewGeneric
     End Property
 
     ''' <summary>
-    ''' This variant has no lParentContact check and no special base list for PRODUCT_SERVICE or
-    ''' membership views. It adds [CONTACT].[CONTACTID] whenever [CONTACT].[CONTACT] is present,
-    ''' in both modes.
+    ''' This variant has no lParentContact check, and only its GROUP BY base has the
+    ''' PRODUCT_SERVICE and membership lists, to match the v6 SELECT it is grouped with. It adds
+    ''' [CONTACT].[CONTACTID] whenever [CONTACT].[CONTACT] is present, in both modes.
     ''' </summary>
     Private ReadOnly Property GetSelectGroupbyStringfromGridExUnified(ByVal isGroupby As Boolean) As String
         Get
@@ -334,7 +337,15 @@ Partial Public Class usrViewGeneric
 
                 If isGroupby Then
                     If Data.SQL.isParentACTEntity(EntityName.ToUpper) Then
-                        lsqlselectgroupbystring = "GROUP BY [" & EntityName.ToUpper & "].[" & EntityName.Replace(" ", "").ToUpper & "ID], [" & EntityName.ToUpper & "].[CREATE_DATE] , [" & EntityName.ToUpper & "].[EDIT_DATE] "
+                        If EntityName = "PRODUCT_SERVICE" Then
+                            lsqlselectgroupbystring = "GROUP BY [OPPORTUNITY].[OPPORTUNITYID], [PRODUCT_SERVICE].[PRODUCTSERVICEID], [" & EntityName.ToUpper & "].[CREATE_DATE] , [" & EntityName.ToUpper & "].[EDIT_DATE] "
+                        Else
+                            lsqlselectgroupbystring = "GROUP BY [" & EntityName.ToUpper & "].[" & EntityName.Replace(" ", "").ToUpper & "ID], [" & EntityName.ToUpper & "].[CREATE_DATE] , [" & EntityName.ToUpper & "].[EDIT_DATE] "
+                        End If
+                    ElseIf (EntityDisplayName.ToUpper = "Group_Membership".ToUpper Or EntityDisplayName.ToUpper = "Company_Membership".ToUpper Or EntityDisplayName.ToUpper = "Contact_Groups".ToUpper Or EntityDisplayName.ToUpper = "Contact_Company".ToUpper) AndAlso HostTableName = ACTTableName.Company Then
+                        lsqlselectgroupbystring = "GROUP BY [COMPANY].[COMPANYID], [COMPANY].[CREATE_DATE] , [COMPANY].[EDIT_DATE] "
+                    ElseIf (EntityDisplayName.ToUpper = "Group_Membership".ToUpper Or EntityDisplayName.ToUpper = "Company_Membership".ToUpper Or EntityDisplayName.ToUpper = "Contact_Groups".ToUpper Or EntityDisplayName.ToUpper = "Contact_Company".ToUpper) AndAlso HostTableName = ACTTableName.Group Then
+                        lsqlselectgroupbystring = "GROUP BY [GROUP].[GROUPID], [GROUP].[CREATE_DATE] , [GROUP].[EDIT_DATE] "
                     Else
                         lsqlselectgroupbystring = "GROUP BY [" & EntityName.ToUpper & "].[" & EntityName.Replace(" ", "").ToUpper & "ID] , [" & EntityName.ToUpper & "].[ParentEntityID], [" & EntityName.ToUpper & "].[ParentEntityName], [" & EntityName.ToUpper & "].[CREATE_DATE] , [" & EntityName.ToUpper & "].[EDIT_DATE] "
                     End If
@@ -355,9 +366,10 @@ Partial Public Class usrViewGeneric
                                     If isGroupby Then
                                         lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager)
                                     Else
-                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager) & " AS [" & lChartSeries.ArgumentDataMember & "]"
+                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lChartSeries.ArgumentDataMember, Nothing, False, Me.EntityManager)
+                                        If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lChartSeries.ArgumentDataMember & "]"
                                     End If
-                                    If lsqlColumn IsNot String.Empty Then
+                                    If lsqlColumn <> String.Empty Then
                                         If Not lsqlselectgroupbystring.ToUpper.Contains(lsqlColumn.ToUpper) Then
                                             lsqlselectgroupbystring &= "," & lsqlColumn
                                         End If
@@ -373,9 +385,10 @@ Partial Public Class usrViewGeneric
                                     If isGroupby Then
                                         lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager)
                                     Else
-                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager) & " AS [" & lValueDataMember & "]"
+                                        lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lValueDataMember, Nothing, False, Me.EntityManager)
+                                        If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lValueDataMember & "]"
                                     End If
-                                    If lsqlColumn IsNot String.Empty Then
+                                    If lsqlColumn <> String.Empty Then
                                         If Not lsqlselectgroupbystring.ToUpper.Contains(lsqlColumn.ToUpper) Then
                                             lsqlselectgroupbystring &= "," & lsqlColumn
                                         End If
@@ -392,9 +405,10 @@ Partial Public Class usrViewGeneric
                                         If isGroupby Then
                                             lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager)
                                         Else
-                                            lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager) & " AS [" & lfieldname & "]"
+                                            lsqlColumn = ConvertDataMemberForOLEDB2(ACTTableName.None, Me.EntityName, lfieldname, Nothing, False, Me.EntityManager)
+                                            If lsqlColumn <> String.Empty Then lsqlColumn &= " AS [" & lfieldname & "]"
                                         End If
-                                        If lsqlColumn IsNot String.Empty Then
+                                        If lsqlColumn <> String.Empty Then
                                             If Not lsqlselectgroupbystring.ToUpper.Contains(lsqlColumn.ToUpper) Then
                                                 lsqlselectgroupbystring &= "," & lsqlColumn
                                             End If

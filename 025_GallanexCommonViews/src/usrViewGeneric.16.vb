@@ -203,9 +203,10 @@ Partial Public Class usrViewGeneric
                                                                                    s.ArgumentDataMember,
                                                                                    Nothing,
                                                                                    False,
-                                                                                   EntityManager) & " AS [" & s.ArgumentDataMember & "]"
+                                                                                   EntityManager)
                             '
-                            If strTempChartFieldName IsNot String.Empty Then
+                            If strTempChartFieldName <> String.Empty Then
+                                strTempChartFieldName &= " AS [" & s.ArgumentDataMember & "]"
                                 If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                             End If
 
@@ -221,9 +222,10 @@ Partial Public Class usrViewGeneric
                                                                                        dm,
                                                                                        Nothing,
                                                                                        False,
-                                                                                       EntityManager) & " AS [" & dm & "]"
+                                                                                       EntityManager)
                                 '
-                                If strTempChartFieldName IsNot String.Empty Then
+                                If strTempChartFieldName <> String.Empty Then
+                                    strTempChartFieldName &= " AS [" & dm & "]"
                                     If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                                 End If
 
@@ -254,9 +256,10 @@ Partial Public Class usrViewGeneric
                                                                                strTempSummaryField, _
                                                                                Nothing, _
                                                                                False, _
-                                                                               EntityManager) & " AS [" & strTempSummaryField & "]"
+                                                                               EntityManager)
                                     '
-                                    If strTempChartFieldName IsNot String.Empty Then
+                                    If strTempChartFieldName <> String.Empty Then
+                                        strTempChartFieldName &= " AS [" & strTempSummaryField & "]"
                                         If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                                     End If
 
