@@ -74,7 +74,7 @@ Partial Public Class usrViewGeneric
             SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [CONTACT_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [CONTACT_" & EntityName & "].[" & EntityName & "ID]"
           End If
           ' Records with an empty ParentEntityID are excluded.
-          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
 
           ' The text is appended after AND as given, so it must be a complete condition with no
           ' leading WHERE or AND.
@@ -106,7 +106,7 @@ Partial Public Class usrViewGeneric
             SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [COMPANY_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [COMPANY_" & EntityName & "].[" & EntityName & "ID]"
           End If
 
-          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
 
           If WhereStringForOneRecord <> String.Empty Then SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
 
@@ -132,7 +132,7 @@ Partial Public Class usrViewGeneric
             SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [GROUP_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [GROUP_" & EntityName & "].[" & EntityName & "ID]"
           End If
 
-          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
 
           If WhereStringForOneRecord <> String.Empty Then SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
 
@@ -158,7 +158,7 @@ Partial Public Class usrViewGeneric
             SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [OPPORTUNITY_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [OPPORTUNITY_" & EntityName & "].[" & EntityName & "ID]"
           End If
 
-          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+          SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
 
           If WhereStringForOneRecord <> String.Empty Then SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
 
@@ -199,6 +199,7 @@ Partial Public Class usrViewGeneric
 
         Dim randomLookup As New Dictionary(Of String, String)
         Dim deleteList As New ArrayList
+        Try
         ' /// Take the first occurance of the entity record and flag the duplicate as 
         ' /// ready for delete from the DataSet
         For Each dRow As DataRow In ds.Tables(0).Rows
@@ -221,9 +222,11 @@ Partial Public Class usrViewGeneric
           ds.Tables(0).Rows.Remove(rowToDelete)
         Next
 
+        Finally
         If IncomingCriteriaHasEntityName = True Then
           frmProgress.Close()
         End If
+        End Try
 
         If ds.Tables.Count > 0 Then
           If ds.Tables(0).Columns.Count > 0 Then
@@ -427,7 +430,7 @@ Partial Public Class usrViewGeneric
       If IsParentCompany = True Then SQLCurrentFrom = SQLCurrentFrom & " LEFT JOIN COMPANY ON CONTACT.COMPANYID = COMPANY.COMPANYID"
       ' GROUP is a reserved SQL word, hence the brackets. One-to-many joins like this repeat
       ' contact rows, which the OneRowPerRecord pass can collapse.
-      If IsParentGroup = True Then SQLCurrentFrom = SQLCurrentFrom & " LEFT JOIN GROUP_CONTACT ON CONTACT.CONTACTID = GROUP_CONTACT.CONTACTID INNER JOIN [GROUP] ON [GROUP].GROUPID = GROUP_CONTACT.GROUPID"
+      If IsParentGroup = True Then SQLCurrentFrom = SQLCurrentFrom & " LEFT JOIN GROUP_CONTACT ON CONTACT.CONTACTID = GROUP_CONTACT.CONTACTID LEFT JOIN [GROUP] ON [GROUP].GROUPID = GROUP_CONTACT.GROUPID"
       If IsParentOpportunity = True Then SQLCurrentFrom = SQLCurrentFrom & " LEFT Join CONTACT_OPPORTUNITY On CONTACT.CONTACTID = CONTACT_OPPORTUNITY.CONTACTID LEFT Join OPPORTUNITY ON CONTACT_OPPORTUNITY.OPPORTUNITYID = OPPORTUNITY.OPPORTUNITYID"
       ' /// Incase of Criteria created from Grid Filed, the Activity table has been join to the main table
       If HostApplicationType = GallanexEnumorators.HostApplicationType.WinDesktop Then

@@ -72,7 +72,7 @@ Partial Public Class usrViewGeneric
                     Else
                         SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [CONTACT_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [CONTACT_" & EntityName & "].[" & EntityName & "ID]"
                     End If
-                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
                     ' An empty string adds no restriction; otherwise the text is appended as raw
                     ' SQL after AND and must be a valid predicate.
                     If WhereStringForOneRecord <> String.Empty Then
@@ -97,7 +97,7 @@ Partial Public Class usrViewGeneric
                     Else
                         SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [COMPANY_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [COMPANY_" & EntityName & "].[" & EntityName & "ID]"
                     End If
-                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
                     If WhereStringForOneRecord <> String.Empty Then
                         SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
                     End If
@@ -118,7 +118,7 @@ Partial Public Class usrViewGeneric
                     Else
                         SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [GROUP_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [GROUP_" & EntityName & "].[" & EntityName & "ID]"
                     End If
-                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
                     If WhereStringForOneRecord <> String.Empty Then
                         SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
                     End If
@@ -141,7 +141,7 @@ Partial Public Class usrViewGeneric
                     Else
                         SQLCurrentFrom = "FROM  [" & EntityName & "]  INNER JOIN " & ParentTableName & " ON [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]  INNER JOIN [OPPORTUNITY_" & EntityName & "] ON [" & EntityName & "].[" & EntityName & "ID] = [OPPORTUNITY_" & EntityName & "].[" & EntityName & "ID]"
                     End If
-                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '') AND  [" & EntityName & "].[ParentEntityID] = [" & ParentTableName & "].[" & ParentTableName & "ID]"
+                    SQLCurrentWhere = " ([" & EntityName & "].[ParentEntityID] <> '')"
                     If WhereStringForOneRecord <> String.Empty Then
                         SQLCurrentWhere = SQLCurrentWhere & " AND " & WhereStringForOneRecord
                     End If
@@ -176,6 +176,7 @@ Partial Public Class usrViewGeneric
                     End If
                     Dim IDList As New Dictionary(Of String, String)
                     Dim RowsToDelete As New ArrayList
+                    Try
                     For Each rItem As DataRow In localDataSet.Tables(0).Rows
                         If RowCountGreaterThan1000 = True Then
                             ProgressBar.ProgressBar1.PerformStep()
@@ -208,9 +209,11 @@ Partial Public Class usrViewGeneric
                     For Each rItem As DataRow In RowsToDelete
                         localDataSet.Tables(0).Rows.Remove(rItem)
                     Next
+                    Finally
                     If RowCountGreaterThan1000 = True Then
                         ProgressBar.Close()
                     End If
+                    End Try
 
                 End If
 
