@@ -218,8 +218,6 @@ Partial Public Class usrViewGeneric
                 Else
                     SQLCurrentWhere = GetWhereStringFromUI(ACTTableName.GROUP)
                 End If
-            ElseIf HostTableName = ACTTableName.ACTIVITY Then
-                Dim strSELECT As String = GetSelectStringfromGridEx("ACTIVITY")
             Else
                 strCustomCode = "GROUP_" & EntityName.Replace(" ", "")
                 If strCustomCode.Length > 27 Then strCustomCode = strCustomCode.Substring(0, 27)
