@@ -214,10 +214,6 @@ Partial Class usrViewGeneric
                                 row("ORGANIZER") = currentActivity.Organizer
                                 row("IS_PRIVATE") = currentActivity.IsPrivate
                                 row("RECORD_CREATOR") = currentActivity.ScheduledBy
-                                ' This column is assigned a second time here. The last assignment
-                                ' to a column wins, so any reordering of these lines changes what
-                                ' the row holds.
-                                row("START_DATE_TIME") = currentActivity.OccurEndTime
                             End If
                             dsData.Tables(0).Rows.Add(row)
                         End If

@@ -298,8 +298,6 @@ Partial Public Class usrViewGeneric
                                 ActivityRow("ORGANIZER") = ACTActivity.Organizer
                                 ActivityRow("IS_PRIVATE") = ACTActivity.IsPrivate
                                 ActivityRow("RECORD_CREATOR") = ACTActivity.ScheduledBy
-                                ActivityRow("START_DATE_TIME") = ACTActivity.OccurEndTime
-
                             End If
 
                             ResultSet.Tables(0).Rows.Add(ActivityRow)
