@@ -55,7 +55,7 @@ Partial Public Class usrViewGeneric
     ''' </summary>
     Private Sub RefreshVirtualEntityListV7()
 
-        ' Errors are swallowed. The list then keeps whatever positions were added before the
+        ' Errors are logged. The list then keeps whatever positions were added before the
         ' failure, or stays empty.
         Try
             'Reset the Entity list
@@ -99,7 +99,7 @@ Partial Public Class usrViewGeneric
                     Else
                         'Default behavior
 
-                        If Me.HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
+                        If Me.HostApplication.ApplicationState.CurrentOpportunities IsNot Nothing AndAlso Me.HostApplication.ApplicationState.CurrentOpportunities.Count = 0 Then
                             ' The sort is set on the opportunity list while it is still empty,
                             ' before LookupAllOpportunities runs.
                             Dim s(0) As Act.Shared.Collections.SortCriteria
@@ -137,7 +137,7 @@ Partial Public Class usrViewGeneric
                     End If
             End Select
         Catch ex As Exception
-
+            LogError.Write(ex, "RefreshVirtualEntityListV7")
         End Try
 
     End Sub
