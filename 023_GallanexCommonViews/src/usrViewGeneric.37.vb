@@ -123,7 +123,7 @@ Partial Public Class usrViewGeneric
                             RefreshDataBindings(True)
                         End If
                     Else
-                        ' A failure while loading is dropped here, so RestoreGroupsState below
+                        ' A failure while loading is logged here, so RestoreGroupsState below
                         ' still runs.
                         Try
                             Cursor.Current = Cursors.WaitCursor
@@ -141,6 +141,7 @@ Partial Public Class usrViewGeneric
                                 End If
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "RefreshList:Load")
                         Finally
                         End Try
                     End If
@@ -215,7 +216,7 @@ Partial Public Class usrViewGeneric
                                     Dim groupId As String = HostApplication.ApplicationState.CurrentGroup.ID.ToString()
                                     whereSql = " (CONVERT([CHAR](36),[" & EntityTabMode.ToString().ToUpper() & "].[" & EntityTabMode.ToString().ToUpper() & "ID]) = '" & groupId & "')"
                                 End If
-                                joinSql = " INNER Join GROUP_HISTORY ON HISTORY.HISTORYID = GROUP_HISTORY.HISTORYID  INNER Join GROUP ON GROUP_HISTORY.GROUPID = GROUP.GROUPID "
+                                joinSql = " INNER Join GROUP_HISTORY ON HISTORY.HISTORYID = GROUP_HISTORY.HISTORYID  INNER Join [GROUP] ON GROUP_HISTORY.GROUPID = [GROUP].GROUPID "
                             Case EntityTabMode.Opportunity
                                 If HostApplication.ApplicationState.CurrentOpportunity IsNot Nothing Then
                                     Dim opportunityId As String = HostApplication.ApplicationState.CurrentOpportunity.ID.ToString()
@@ -242,7 +243,7 @@ Partial Public Class usrViewGeneric
                             ' rows for every aggregate in this query, not just the sum.
                             If sql.Contains("SUM([DURATION])") Then
                                 If sql.ToUpper().Contains("WHERE ") Then
-                                    sql &= "AND HISTORY.Duration > -1"
+                                    sql &= " AND HISTORY.Duration > -1"
                                 Else
                                     sql &= " WHERE HISTORY.Duration > -1"
                                 End If
