@@ -80,7 +80,11 @@ Partial Public Class usrViewGeneric
                             End If
                         End If
                     Else
-                        FilterIndicatorUpdate(usrGridExGeneric.GridEX.RecordCount, EntityList.Count)
+                        If EntityList IsNot Nothing Then
+                            FilterIndicatorUpdate(usrGridExGeneric.GridEX.RecordCount, EntityList.Count)
+                        Else
+                            FilterIndicatorUpdate(usrGridExGeneric.GridEX.RecordCount, usrGridExGeneric.GridEX.RecordCount)
+                        End If
                     End If
 
 

@@ -355,9 +355,13 @@ Partial Public Class usrViewGeneric
                         ' With no grid filter, other tables show zero for both counts.
                         FilterIndicatorUpdate(0, 0)
                     Else
-                        ' If oDSEntitySubItems is Nothing or has no EntityItems table, the error
-                        ' is logged and the indicator keeps its old values.
-                        FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.oDSEntitySubItems.Tables("EntityItems").Rows.Count)
+                        ' If oDSEntitySubItems is Nothing or has no EntityItems table, the total is
+                        ' the grid count.
+                        If Me.oDSEntitySubItems IsNot Nothing AndAlso Me.oDSEntitySubItems.Tables("EntityItems") IsNot Nothing Then
+                            FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.oDSEntitySubItems.Tables("EntityItems").Rows.Count)
+                        Else
+                            FilterIndicatorUpdate(Me.usrGridExGeneric.GridEX.RecordCount, Me.usrGridExGeneric.GridEX.RecordCount)
+                        End If
                     End If
             End Select
 
