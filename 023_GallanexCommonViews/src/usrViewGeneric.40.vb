@@ -90,7 +90,7 @@ Partial Public Class usrViewGeneric
                             newCopySourceChild.DataMember = getColumn.DataMember
                             newCopySourceChild.BoundMode = getColumn.BoundMode
                             newCopySourceChild.Visible = True
-                            Me.usrGridExGeneric.GridEX.RootTable.ChildTables(0).Columns.Insert(ChildColumnCount, newCopySourceChild)
+                            Me.usrGridExGeneric.GridEX.RootTable.ChildTables(0).Columns.Add(newCopySourceChild)
                         End If
                     Next
 

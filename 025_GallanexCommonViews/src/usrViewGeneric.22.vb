@@ -193,7 +193,7 @@ Partial Public Class usrViewGeneric
                                         oColumnCol.Visible = True
 
 
-                                        usrGridExGeneric.GridEX.RootTable.ChildTables(0).Columns.Insert(j, oColumnCol)
+                                        usrGridExGeneric.GridEX.RootTable.ChildTables(0).Columns.Add(oColumnCol)
                                     End If
                                 Next
 
