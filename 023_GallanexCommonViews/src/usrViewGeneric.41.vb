@@ -33,6 +33,7 @@ Partial Public Class usrViewGeneric
 #Region "Act Functions / sub"
 
     Private Sub ACTMenuRefresh()
+        Dim handlersRemoved As Boolean = False
         Try
             ' A hidden or unparented control skips the refresh.
             If Not Me.Visible Then Exit Sub
@@ -41,6 +42,7 @@ Partial Public Class usrViewGeneric
             ' Host handlers are detached while the view is checked and the list reloads, then
             ' reattached below.
             RemoveHostAppplicationHandlers()
+            handlersRemoved = True
 
             If HostApplicationType = GallanexEnumorators.HostApplicationType.ACT Then
                 'check if it is the dashboard view
@@ -146,12 +148,14 @@ Partial Public Class usrViewGeneric
                 End If
             End If
             AddHostAppplicationHandlers()
+            handlersRemoved = False
             ' The sort-menu click handler is removed after every refresh, so each attachment
             ' triggers at most one refresh.
             RemoveHandler ACTMenuSortCommandBar.Click, RefreshSortChange
 
         Catch ex As Exception
             LogError.Write(ex, "ACTMenuRefresh")
+            If handlersRemoved Then AddHostAppplicationHandlers()
         End Try
     End Sub
 
@@ -258,7 +262,7 @@ Partial Public Class usrViewGeneric
                     ' last day of last month.
                     Return " BETWEEN  DATEADD(MONTH, DateDiff(MONTH, 0, GetDate())-1, 0) AND DateAdd(MONTH, DateDiff(MONTH, -1, GetDate())-1, -1)"
                 Case "20"
-                    Return " BETWEEN  DateAdd(MONTH, DateDiff(MONTH, 0, GetDate())-1, 0) AND DateAdd(MONTH, DateDiff(MONTH, -1, GetDate())-1, -1)"
+                    Return " BETWEEN  DateAdd(qq, DateDiff(qq, 0, GetDate())-1, 0) AND DateAdd(dd, -1, DateAdd(qq, DateDiff(qq, 0, GetDate()), 0))"
 
                 Case "21"
                     ' Whole calendar years are built with DATEFROMPARTS from January 1 to

@@ -308,10 +308,12 @@ Partial Public Class usrViewGeneric
     ''' looking at.
     ''' </summary>
     Private Sub ACTMenuRefresh()
+        Dim handlersRemoved As Boolean = False
         Try
-            ' Host handlers are detached while the refresh runs and reattached at the end. The
-            ' reattach runs only if nothing before it throws.
+            ' Host handlers are detached while the refresh runs and reattached at the end, or in
+            ' the Catch when something before that throws.
             RemoveHostAppplicationHandlers()
+            handlersRemoved = True
             If HostApplicationType = GallanexEnumorators.HostApplicationType.ACT Then
                 ' The comparison is made in upper case on both sides, so the casing of EntityName
                 ' does not matter.
@@ -356,8 +358,10 @@ Partial Public Class usrViewGeneric
                 End If
             End If
             AddHostAppplicationHandlers()
+            handlersRemoved = False
         Catch ex As Exception
             Write(ex, "ACTMenuRefresh")
+            If handlersRemoved Then AddHostAppplicationHandlers()
         End Try
     End Sub
 

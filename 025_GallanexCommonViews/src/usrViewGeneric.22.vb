@@ -493,6 +493,7 @@ Partial Public Class usrViewGeneric
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ACTMenuRefresh()
+        Dim handlersRemoved As Boolean = False
         Try
             ' A hidden control, or one not placed on a form, is not refreshed.
             If Not (Me.Visible) Then
@@ -506,6 +507,7 @@ Partial Public Class usrViewGeneric
             ' Host handlers are removed for the duration of the refresh, so events raised by
             ' RefreshList do not re-enter this method. They are added back after the refresh.
             RemoveHostAppplicationHandlers()
+            handlersRemoved = True
 
             If HostApplicationType = HostApplicationType.ACT Then
                 'Don't wast time refreshing if we are on the wrong tab
@@ -560,11 +562,13 @@ Partial Public Class usrViewGeneric
             End If
 
             AddHostAppplicationHandlers()
+            handlersRemoved = False
             ' RemoveHandler has no effect when ACTFilter was never attached.
             RemoveHandler ACTMenuSortCommandBar.Click, AddressOf ACTFilter
 
         Catch ex As Exception
             LogError.Write(ex, "ACTMenuRefresh")
+            If handlersRemoved Then AddHostAppplicationHandlers()
         End Try
 
 
