@@ -65,10 +65,10 @@ Partial Public Class usrViewGeneric
                     dtStart = DateTime.Parse(sMinDateTime)
                     dtEnd = DateTime.Parse(sMaxDateTime)
                 Case "1"
-                    ' VB's And does not short-circuit, so the date-field preference is read even
-                    ' outside the task view. If that read throws, or returns Nothing so ToUpper
+                    ' AndAlso short-circuits, so the date-field preference is read only in the
+                    ' task view. If that read throws, or returns Nothing so ToUpper
                     ' fails, control goes to the outer Catch.
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Now.Date
                         ' AddMinutes(-1) makes the end 23:59:00 of today, which leaves out the
                         ' final minute.
@@ -80,7 +80,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                     End If
                 Case "2"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.AddDays(1)
                         dtEnd = dtStart.Date.AddDays(1).AddSeconds(-1)
                     Else
@@ -88,7 +88,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(2).Subtract(New TimeSpan(1))
                     End If
                 Case "3"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.AddDays(-1)
                         dtEnd = dtStart.AddDays(1).AddMinutes(-1)
                     Else
@@ -96,7 +96,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.Subtract(New TimeSpan(1))
                     End If
                 Case "4"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = DateTime.Parse(sMinDateTime)
                         ' Date.Today has Kind Local, so ToUniversalTime shifts local midnight by
                         ' the UTC offset. At UTC+2, for example, it becomes 22:00 on the previous
@@ -107,7 +107,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddSeconds(-1)
                     End If
                 Case "5"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.AddDays(1).ToUniversalTime
                         dtEnd = DateTime.Parse(sMaxDateTime)
                     Else
@@ -115,7 +115,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = DateTime.Parse(sMaxDateTime)
                     End If
                 Case "6"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         dtEnd = DateTime.Parse(sMaxDateTime)
                     Else
@@ -123,7 +123,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = DateTime.Parse(sMaxDateTime)
                     End If
                 Case "7" 'Next7
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         ' Eight days minus one tick means the range covers today plus the
                         ' following seven days, up to the last instant of the seventh.
@@ -133,7 +133,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(8).Subtract(New TimeSpan(1))
                     End If
                 Case "8" 'Next30 
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         dtEnd = Date.Today.ToUniversalTime.AddDays(31).Subtract(New TimeSpan(1))
                     Else
@@ -141,7 +141,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(31).Subtract(New TimeSpan(1))
                     End If
                 Case "9" 'Next30 
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         dtEnd = Date.Today.ToUniversalTime.AddDays(31).Subtract(New TimeSpan(1))
                     Else
@@ -149,7 +149,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(31).Subtract(New TimeSpan(1))
                     End If
                 Case "10" 'Next90
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         dtEnd = Date.Today.ToUniversalTime.AddDays(91).Subtract(New TimeSpan(1))
                     Else
@@ -157,7 +157,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(91).Subtract(New TimeSpan(1))
                     End If
                 Case "11"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = Date.Today.ToUniversalTime
                         dtEnd = Date.Today.ToUniversalTime.AddDays(181).Subtract(New TimeSpan(1))
                     Else
@@ -165,7 +165,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(181).Subtract(New TimeSpan(1))
                     End If
                 Case "12"
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = DateTime.Parse(sMinDateTime)
                         dtEnd = Date.Today.ToUniversalTime().AddDays(1).Subtract(New TimeSpan(1))
                     Else
@@ -173,18 +173,15 @@ Partial Public Class usrViewGeneric
                         dtEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                     End If
                 Case "13" 'Past7 (From now)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = Date.Today.ToUniversalTime
-                        dtEnd = Date.Today.ToUniversalTime.AddDays(1).Subtract(New TimeSpan(1))
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                        dtStart = (Date.Today.ToUniversalTime.AddDays(-7)).Subtract(New TimeSpan(1))
+                        dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        dtStart = Date.Today
-                        dtEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
+                        dtStart = (Date.Today.AddDays(-7)).Subtract(New TimeSpan(1))
+                        dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
-
-                    dtStart = (Date.Today.AddDays(-7)).Subtract(New TimeSpan(1))
-                    dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                 Case "14" 'Past30
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = (Date.Today.ToUniversalTime.AddDays(-30)).Subtract(New TimeSpan(1))
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
@@ -194,7 +191,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "15" 'Past30
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = (Date.Today.ToUniversalTime.AddDays(-30)).Subtract(New TimeSpan(1))
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
@@ -202,7 +199,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "16" 'Past90
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = (Date.Today.ToUniversalTime.AddDays(-90)).Subtract(New TimeSpan(1))
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
@@ -210,7 +207,7 @@ Partial Public Class usrViewGeneric
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "17" 'Past180
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
                         dtStart = (Date.Today.ToUniversalTime.AddDays(-180)).Subtract(New TimeSpan(1))
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
@@ -252,8 +249,8 @@ Partial Public Class usrViewGeneric
                     dtStart = dtStart.AddDays(7)
                     dtEnd = dtEnd.AddDays(7)
                 Case "27" 'Next Month
-                    dtStart = (Date.Today.AddDays(-Date.Today.Day)).AddMonths(1).AddDays(1)
-                    dtEnd = ((Date.Today.AddDays(-Date.Today.Day)).AddMonths(2).AddDays(1)).Subtract(New TimeSpan(1))
+                    dtStart = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1)
+                    dtEnd = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
                 Case "28" 'Next Quarter
                     ' Integer division maps months 1-3 to quarter 1 and so on, and the extra +1
                     ' selects the following quarter. In May, iQuarter is 3, so the start is 1

@@ -100,7 +100,7 @@ Partial Public Class usrViewGeneric
                     dtEndDate = Date.Parse(sMaxEndDate)
                 ElseIf sDateRange = "Today" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.ToUniversalTime
                         ' The end is the start of today plus one day minus one tick. For example,
                         ' at UTC+2 local midnight becomes 22:00 UTC the previous day, and the end
@@ -114,7 +114,7 @@ Partial Public Class usrViewGeneric
 
                 ElseIf sDateRange = "Tomorrow" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.AddDays(1).ToUniversalTime
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(2).Subtract(New TimeSpan(1)) 'adds 48 hours and minuses 1 tick to get the end of tomorrow
                     Else
@@ -125,7 +125,7 @@ Partial Public Class usrViewGeneric
 
                 ElseIf sDateRange = "Yesterday" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.AddDays(-1).ToUniversalTime
                         dtEndDate = Date.Today.ToUniversalTime.Subtract(New TimeSpan(1))
 
@@ -136,7 +136,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf sDateRange = "Past" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Parse(sMinStartDate)
                         ' The end is the start of today, not the last tick of yesterday.
                         dtEndDate = Date.Today.ToUniversalTime
@@ -147,7 +147,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf sDateRange = "Future" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.AddDays(1).ToUniversalTime
                         dtEndDate = Date.Parse(sMaxEndDate)
 
@@ -158,7 +158,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf sDateRange = "Today and Future" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.ToUniversalTime
                         dtEndDate = Date.Parse(sMaxEndDate)
 
@@ -169,7 +169,7 @@ Partial Public Class usrViewGeneric
                     End If
                 ElseIf sDateRange = "Today and Past" Then
                     'If we are in the task view then we procedure the Local date and time is important)
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Parse(sMinStartDate)
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(1).Subtract(New TimeSpan(1)) 'adds 24 hours and minuses 1 tick to get the end of today
 
@@ -183,7 +183,7 @@ Partial Public Class usrViewGeneric
                     'and capturing all of tomorrow where the start time is only just past midnight creates the right result.
                     'For this reason, and for consistency, I have changed the little timezone condition here (and where it's applicable throughout the code).
                     'Account for difference between local time and universal time.
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.ToUniversalTime
                         ' Adding eight days minus a tick covers today plus seven full days. If
                         ' today is the 10th, the end is the 17th at 23:59:59.9999999.
@@ -195,7 +195,7 @@ Partial Public Class usrViewGeneric
 
 
                 ElseIf sDateRange = "Today and Next 30 days" Then
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         dtStartDate = Date.Today.ToUniversalTime
                         ' Adding 31 days minus a tick covers today plus thirty full days.
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(31).Subtract(New TimeSpan(1))
@@ -206,21 +206,16 @@ Partial Public Class usrViewGeneric
 
 
                 ElseIf sDateRange = "Today and Last 7 days" Then
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
-                        dtStartDate = Date.Today.ToUniversalTime
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                        dtStartDate = Date.Today.ToUniversalTime.AddDays(-7).Subtract(New TimeSpan(1))
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(1).Subtract(New TimeSpan(1))
                     Else
-                        dtStartDate = Date.Today
+                        dtStartDate = Date.Today.AddDays(-7).Subtract(New TimeSpan(1))
                         dtEndDate = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                     End If
-                    ' These two lines replace whatever the branch above set, so this range is
-                    ' always local time, whatever the view. If today is the 10th, the range runs
-                    ' from the 2nd at 23:59:59.9999999 to the 10th at 23:59:59.9999999.
-                    dtStartDate = Date.Today.AddDays(-7).Subtract(New TimeSpan(1))
-                    dtEndDate = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
 
                 ElseIf sDateRange = "Today and Last 30 days" Then
-                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" And (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
+                    If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
                         ' Starting one tick before midnight thirty days back includes that whole
                         ' day.
                         dtStartDate = Date.Today.ToUniversalTime.AddDays(-30).Subtract(New TimeSpan(1))
