@@ -142,6 +142,7 @@ Partial Public Class usrViewGeneric
     ''' the item edit form.
     ''' </summary>
     Public Sub SubItemNew()
+        Dim bHandlersRemoved As Boolean = False
         Try
             Cursor.Current = Cursors.WaitCursor
             ' The entity list array is refreshed before creating every kind of record except
@@ -150,8 +151,9 @@ Partial Public Class usrViewGeneric
                 RefreshEntityListArray()
             End If
             ' Host application handlers are removed while the record is created, and they are
-            ' added back after the outer Select completes.
+            ' added back when the method ends.
             RemoveHostAppplicationHandlers()
+            bHandlersRemoved = True
             Dim oSubEntityItem As CustomSubEntityGallanex = Nothing
             Select Case HostTableName
 
@@ -243,7 +245,7 @@ Partial Public Class usrViewGeneric
                                         If HostApplication.ApplicationState.CurrentCompany IsNot Nothing Then
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
-                                            Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                            Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                             frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
                                             Dim res As DialogResult = frmselect.ShowDialog()
                                             ' Cancelling the selection dialog ends the method, and
@@ -253,12 +255,13 @@ Partial Public Class usrViewGeneric
                                             Else
                                                 Exit Sub
                                             End If
+                                            End Using
                                         End If
                                     Case "Act.UI.IGroupDetailView"
                                         If HostApplication.ApplicationState.CurrentGroup IsNot Nothing Then
                                             oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                         Else
-                                            Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                            Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                             frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
                                             Dim res As DialogResult = frmselect.ShowDialog()
                                             If res = Windows.Forms.DialogResult.OK Then
@@ -266,6 +269,7 @@ Partial Public Class usrViewGeneric
                                             Else
                                                 Exit Sub
                                             End If
+                                            End Using
                                         End If
 
                                     Case "Act.UI.IOpportunityDetailView"
@@ -305,7 +309,7 @@ Partial Public Class usrViewGeneric
                                         If HostApplication.ApplicationState.CurrentCompany IsNot Nothing Then
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
-                                            Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                            Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                             frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
                                             Dim res As DialogResult = frmselect.ShowDialog()
                                             If res = Windows.Forms.DialogResult.OK Then
@@ -313,12 +317,13 @@ Partial Public Class usrViewGeneric
                                             Else
                                                 Exit Sub
                                             End If
+                                            End Using
                                         End If
                                     Case GallanexEnumorators.EntityTabMode.Group
                                         If HostApplication.ApplicationState.CurrentGroup IsNot Nothing Then
                                             oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                         Else
-                                            Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                            Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                             frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
                                             Dim res As DialogResult = frmselect.ShowDialog()
                                             If res = Windows.Forms.DialogResult.OK Then
@@ -326,6 +331,7 @@ Partial Public Class usrViewGeneric
                                             Else
                                                 Exit Sub
                                             End If
+                                            End Using
                                         End If
 
                                     Case GallanexEnumorators.EntityTabMode.Opportunities
@@ -369,7 +375,7 @@ Partial Public Class usrViewGeneric
                                         If HostApplication.ApplicationState.CurrentCompany IsNot Nothing Then
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
-                                            Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                            Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                             frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
                                             Dim res As DialogResult = frmselect.ShowDialog()
                                             ' Unlike the Standard and Custom modes, cancelling
@@ -379,6 +385,7 @@ Partial Public Class usrViewGeneric
                                             If res = Windows.Forms.DialogResult.OK Then
                                                 oCompanyList = frmselect.SelectedCompanies
                                             End If
+                                            End Using
                                         End If
                                     End If
                                     If oCompanyList Is Nothing Then
@@ -386,12 +393,13 @@ Partial Public Class usrViewGeneric
                                             If HostApplication.ApplicationState.CurrentGroup IsNot Nothing Then
                                                 oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                             Else
-                                                Dim frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
+                                                Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
                                                 frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
                                                 Dim res As DialogResult = frmselect.ShowDialog()
                                                 If res = Windows.Forms.DialogResult.OK Then
                                                     oGroupList = frmselect.SelectedGroups
                                                 End If
+                                                End Using
                                             End If
                                         End If
                                         If oGroupList Is Nothing Then
@@ -531,16 +539,17 @@ Partial Public Class usrViewGeneric
                             End Try
                     End Select
             End Select
-            AddHostAppplicationHandlers()
         Catch ex As PermissionDeniedException
             ' Permission errors are shown to the user instead of being logged.
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Catch ex As System.Exception
             LogError.Write(ex, "SubItemNew")
+        Finally
+            If bHandlersRemoved Then
+                AddHostAppplicationHandlers()
+            End If
+            Cursor.Current = Cursors.Default
         End Try
-        ' This sits after the Try, so the cursor is reset after a caught exception as well as
-        ' after normal completion.
-        Cursor.Current = Cursors.Default
     End Sub
 #End Region
 #Region "SubEntityItem"
@@ -550,6 +559,7 @@ Partial Public Class usrViewGeneric
     ''' Nothing.
     ''' </summary>
     Public Sub ContactItemEdit(ByVal cContact As Contact)
+        Dim bHandlerRemoved As Boolean = False
         Try
             Cursor.Current = Cursors.WaitCursor
 
@@ -557,6 +567,7 @@ Partial Public Class usrViewGeneric
 
                 If HostApplicationType = GallanexEnumorators.HostApplicationType.ApplicationAddin Then
                     RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                    bHandlerRemoved = True
                 End If
                 EditingActive = True
                 Dim iUseEditMode As Integer = 0
@@ -661,6 +672,10 @@ Partial Public Class usrViewGeneric
             RefreshList()
         Catch ex As System.Exception
             LogError.Write(ex, "ContactItemEdit:Sender")
+            If bHandlerRemoved Then
+                RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+            End If
         End Try
 
     End Sub

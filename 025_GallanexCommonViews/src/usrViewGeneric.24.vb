@@ -50,8 +50,8 @@ Partial Public Class usrViewGeneric
             Cursor.Current = Cursors.WaitCursor
 
             ' Host application handlers are removed while the new record is created, so host
-            ' record changes do not refresh this view mid-creation. They are restored once the
-            ' table-specific step finishes.
+            ' record changes do not refresh this view mid-creation. They are restored when the
+            ' method ends, cancelled or not.
             RemoveHostAppplicationHandlers()
             Dim EntitySub As CustomSubEntityGallanex = Nothing
 
@@ -175,13 +175,14 @@ Partial Public Class usrViewGeneric
 
                                                 ' With no current company the user picks companies;
                                                 ' cancelling the dialog cancels the new item.
-                                                Dim Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
+                                                Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
                                                 Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
                                                 If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                                     EntityCompanies = Selectform.SelectedCompanies
                                                 Else
                                                     Exit Sub
                                                 End If
+                                                End Using
 
 
                                             End If
@@ -195,7 +196,7 @@ Partial Public Class usrViewGeneric
                                             Else
                                                 ' With no current group the user picks groups;
                                                 ' cancelling the dialog cancels the new item.
-                                                Dim Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
+                                                Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
                                                 Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 
                                                 If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -203,6 +204,7 @@ Partial Public Class usrViewGeneric
                                                 Else
                                                     Exit Sub
                                                 End If
+                                                End Using
                                             End If
                                         Case GallanexEnumorators.EntityTabMode.opportunity
                                             EntityOpportunity = HostFramework.Opportunities.GetOpportunityAsOpportunityList _
@@ -262,11 +264,12 @@ Partial Public Class usrViewGeneric
                                                 ' Unlike the company tab, cancelling this dialog
                                                 ' does not stop the new item. The search just moves
                                                 ' on to groups.
-                                                Dim Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
+                                                Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
                                                 Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
                                                 If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                                     EntityCompanies = Selectform.SelectedCompanies
                                                 End If
+                                                End Using
 
 
                                             End If
@@ -279,13 +282,14 @@ Partial Public Class usrViewGeneric
                                                     Me.HostApplication.ApplicationState.CurrentGroup _
                                                     )
                                                 Else
-                                                    Dim Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
+                                                    Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
                                                     Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 
                                                     If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                                         EntityGroups = Selectform.SelectedGroups
 
                                                     End If
+                                                    End Using
                                                 End If
                                             End If
                                             If EntityGroups Is Nothing Then
@@ -458,7 +462,6 @@ Partial Public Class usrViewGeneric
                         e = New CustomEntityItemEventArgs(EntitySub, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
                         RaiseEvent EventAfterNew(EntitySub, e)
                 End Select
-                AddHostAppplicationHandlers()
 
             End If
         Catch ex As Act.Framework.PermissionDeniedException
@@ -466,9 +469,11 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Catch ex As Exception
             LogError.Write(ex, "SubItemNew")
+        Finally
+            ' Handlers and cursor are restored on every exit, the cancel exits included.
+            AddHostAppplicationHandlers()
+            Cursor.Current = Cursors.Default
         End Try
-        ' The cursor is reset after a normal finish and after either handled exception.
-        Cursor.Current = Cursors.Default
     End Sub
 
     ''' <summary>
@@ -484,6 +489,7 @@ Partial Public Class usrViewGeneric
     Public Sub ContactItemEdit(ByVal cContact As Act.Framework.Contacts.Contact)
         'Only applicapte for aget current entity
         Dim CurrentID As System.Guid
+        Dim bHandlersRemoved As Boolean = False
 
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -500,6 +506,7 @@ Partial Public Class usrViewGeneric
                     RemoveHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                 End If
                 GridEXRemoveHandlers()
+                bHandlersRemoved = True
 
                 Dim e As New CustomEntityItemEventArgs(cContact, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
                 RaiseEvent EventBeforeEdit(cContact, e)
@@ -591,6 +598,13 @@ Partial Public Class usrViewGeneric
             RefreshList()
         Catch ex As Exception
             LogError.Write(ex, "ContactItemEdit:Sender")
+            If bHandlersRemoved Then
+                If HostApplicationType = GallanexEnumorators.HostApplicationType.Impact Then
+                    RemoveHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                    AddHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                End If
+                GridEXAddHandlers()
+            End If
         End Try
 
     End Sub
