@@ -219,6 +219,7 @@ Partial Public Class usrViewGeneric
                                     End If
 
                                     frmSubEntityItemEditGallanex.ShowInTaskbar = True
+                                    RemoveHandler frmSubEntityItemEditGallanex.FormClosed, AddressOf frmSubEntityItemEdit_FormClosed
                                     AddHandler frmSubEntityItemEditGallanex.FormClosed, AddressOf frmSubEntityItemEdit_FormClosed
 
                                     Dim lAllowAddNextRecord As Boolean = True
@@ -227,7 +228,7 @@ Partial Public Class usrViewGeneric
                                     ' Every form opened in this mode is kept here so
                                     ' IsfrmSubEntityItemEditOpen can find it by item ID. Disposed
                                     ' entries stay in the list and are skipped by the lookups.
-                                    aryfrmSubEntityItem.Add(frmSubEntityItemEditGallanex)
+                                    If Not aryfrmSubEntityItem.Contains(frmSubEntityItemEditGallanex) Then aryfrmSubEntityItem.Add(frmSubEntityItemEditGallanex)
 
                                 End If
 
@@ -251,6 +252,7 @@ Partial Public Class usrViewGeneric
                                     AddHandler Classes.frmSubEntityItemEditGallanex.EventFormClose, RefreshEditFormListEventHandler
                                 End If
 
+                                RemoveHandler frmSubEntityItemEditGallanex.CurrentLayoutFileNameChanged, AddressOf FrmSubEntityItemEditGallanex_CurrentLayoutFileNameChanged
                                 AddHandler frmSubEntityItemEditGallanex.CurrentLayoutFileNameChanged, AddressOf FrmSubEntityItemEditGallanex_CurrentLayoutFileNameChanged
 
                                 oDialogResult = SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cMasterSubEntityManager, cMasterSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, lAllowAddNextRecord, LayoutPathFileName, frmSubEntityItemEditGallanex)
@@ -536,6 +538,7 @@ Partial Public Class usrViewGeneric
                     If dlgDuplicates.ShowDialog() = DialogResult.OK Then
                         Dim xxxx As String = ""
                     End If
+                    dlgDuplicates.Dispose()
 
                     ' The list is refreshed whatever the dialog returns, since the scan may have
                     ' changed records.
