@@ -162,7 +162,7 @@ Partial Public Class usrViewGeneric
 
                             End If
                         Next
-                        RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                        AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                         Me.RefreshList()
                         oProgressBar.Close()
                     End If
@@ -242,7 +242,7 @@ Partial Public Class usrViewGeneric
 
                             End If
                         Next
-                        RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                        AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                         Me.RefreshList()
                         oProgressBar.Close()
                     End If
@@ -251,6 +251,12 @@ Partial Public Class usrViewGeneric
             HostFramework.Contacts.ResumeAncillaryFieldEvents()
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SubItemChangeValues")
+            If HostTableName = Classes.ACTData.ACTTableName.Activities Then HostFramework.Activities.ResumeNotification()
+            If oProgressBar IsNot Nothing AndAlso Not oProgressBar.IsDisposed Then oProgressBar.Close()
+            RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+            AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
     End Sub
     ''' <summary>
@@ -324,6 +330,7 @@ Partial Public Class usrViewGeneric
     ''' <returns>Returns true in success</returns>
     ''' <remarks></remarks>
     Public Function SubItemDelete() As Boolean
+        Dim success As Boolean = False
         Try
             Dim oGrid As GridEX = usrGridExGeneric.GridEX
 
@@ -355,7 +362,7 @@ Partial Public Class usrViewGeneric
                 Case Classes.ACTData.ACTTableName.SubItems
                     ' Sub-items go through the overload that asks for confirmation and refreshes
                     ' the list itself.
-                    SubItemDelete(True)
+                    success = SubItemDelete(True)
 
 
                 Case Classes.ACTData.ACTTableName.Documents
@@ -370,7 +377,7 @@ Partial Public Class usrViewGeneric
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SubItemDelete")
         End Try
-        Return False
+        Return success
 
     End Function
     ''' <summary>
@@ -560,9 +567,8 @@ Partial Public Class usrViewGeneric
             If oSubEntity0 Is Nothing Then Exit Sub
             Dim NeedtoRefresh As Boolean = False
             Dim oSubEntity As Classes.CustomSubEntityGallanex = Nothing
-            ' This inner Catch takes every Exception. Because of that, the permission and
-            ' empty-value message boxes below are reached only for errors raised before this
-            ' point, such as from GetCustomSubEntity.
+            ' This inner Catch takes every other Exception. Permission and empty-value errors
+            ' pass through it to the message boxes below.
             Try
                 RemoveGridEXHandlers()
                 RemoveHostAppplicationHandlers()
@@ -578,8 +584,11 @@ Partial Public Class usrViewGeneric
                     End Try
                 Else
                 End If
-            Catch ex As Exception
+            Catch ex As Exception When Not (TypeOf ex Is Act.Framework.PermissionDeniedException OrElse TypeOf ex Is ACT.Framework.MutableEntities.MutableEntity.FieldCollection.EmptyValueFieldException)
                 LogError.Write(ex, "ShowDuplicatePattern:SubEntityItemDuplicate")
+            Finally
+                AddGridEXHandlers()
+                AddHostAppplicationHandlers()
             End Try
 
         Catch ex_permission As Act.Framework.PermissionDeniedException

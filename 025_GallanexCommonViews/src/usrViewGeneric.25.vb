@@ -405,6 +405,7 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             LogError.Write(ex, "SubItemChangeValues")
+            If HostTableName = ACTData.ACTTableName.Activity Then HostFramework.Activities.ResumeNotification()
 
         End Try
 
@@ -530,7 +531,7 @@ Partial Public Class usrViewGeneric
 
                 Case ACTData.ACTTableName.SubEntity
                     ' SubEntity deletion goes through the confirming overload below.
-                    SubItemDelete(True)
+                    Return SubItemDelete(True)
 
             End Select
 

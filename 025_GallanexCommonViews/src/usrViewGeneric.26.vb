@@ -112,7 +112,7 @@ Partial Public Class usrViewGeneric
                             LogError.Write(ex, "ShowDuplicatePattern:SetCustomEntityDataRowByID")
                         End Try
 
-                    Catch ex As Exception
+                    Catch ex As Exception When Not (TypeOf ex Is Act.Framework.PermissionDeniedException OrElse TypeOf ex Is Act.Framework.MutableEntities.MutableEntity.FieldCollection.EmptyValueFieldException)
                         LogError.Write(ex, "ShowDuplicatePattern:SubEntityItemDuplicate")
                     End Try
                 End If
