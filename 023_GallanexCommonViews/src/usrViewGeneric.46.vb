@@ -62,7 +62,7 @@ Partial Public Class usrViewGeneric
 
         ' Layout, ancillary field events and the grid and host handlers are suspended so that
         ' adding records does not fire host events or grid refreshes for each one. The handlers
-        ' are reattached on the success path and when the dialog is cancelled.
+        ' are reattached and the suspensions lifted on every path out of the function.
         Try
             HostApplication.SuspendLayout()
             HostFramework.Contacts.SuspendAncillaryFieldEvents()
@@ -89,6 +89,8 @@ Partial Public Class usrViewGeneric
                     Application.DoEvents()
                     AddGridEXHandlers()
                     AddHostAppplicationHandlers()
+                    HostApplication.ResumeLayout()
+                    HostFramework.Contacts.ResumeAncillaryFieldEvents()
                     Return Nothing
                 End If
             End If
@@ -162,6 +164,12 @@ Partial Public Class usrViewGeneric
                        entity.GetGroups(Nothing) Is Nothing And
                        entity.GetOpportunities(Nothing) Is Nothing Then
                         MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        entitybindingsource.CancelEdit()
+                        Cursor.Current = Cursors.Default
+                        AddGridEXHandlers()
+                        AddHostAppplicationHandlers()
+                        HostApplication.ResumeLayout()
+                        HostFramework.Contacts.ResumeAncillaryFieldEvents()
                         Return Nothing
                     End If
                     ' A field is copied only when it is writable, has an alias, and its "Duplicate
@@ -216,6 +224,7 @@ Partial Public Class usrViewGeneric
                                     parententityid.SetValue(newchildentity, entity.ID.ToString)
                                     Dim parententityname As MutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", childsubentitymanager)
                                     parententityname.SetValue(newchildentity, CType(entitymanager, CustomEntityManager(Of Classes.CustomSubEntityGallanex)).ManagedEntity.Name)
+                                    newchildentity.Update()
                                 Next
                             End If
                         End If
@@ -255,7 +264,17 @@ Partial Public Class usrViewGeneric
         Catch pde As Act.Framework.PermissionDeniedException
             ' After a permission error the function falls through and returns Nothing.
             MessageBox.Show(pde.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Cursor.Current = Cursors.Default
+            AddGridEXHandlers()
+            AddHostAppplicationHandlers()
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            AddGridEXHandlers()
+            AddHostAppplicationHandlers()
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
             Throw ex
         End Try
 
