@@ -87,8 +87,8 @@ Partial Public Class usrViewGeneric
                 End If
             Next
             If arrRowUniqueNumberID.Count = 1 Then
-                If thisContact.FullName IsNot Nothing Then message = thisContact.FullName
-                If thisContact.Company IsNot Nothing Then message = message & " - " & thisContact.Company
+                If thisContact IsNot Nothing AndAlso thisContact.FullName IsNot Nothing Then message = thisContact.FullName
+                If thisContact IsNot Nothing AndAlso thisContact.Company IsNot Nothing Then message = message & " - " & thisContact.Company
             Else
                 message = "these " & arrRowUniqueNumberID.Count.ToString & " secondary contacts"
             End If
@@ -423,6 +423,7 @@ Partial Public Class usrViewGeneric
                                             HostFramework.StageManager.Processes(0).Stages(0), _
                                             Now.Date.AddDays(60), _
                                             False)
+                NewOppCreated = (opp IsNot Nothing)
 
 
                 ' A failure while linking is only logged. The opportunity already exists and is
