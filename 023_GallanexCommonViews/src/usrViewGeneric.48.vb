@@ -128,6 +128,7 @@ Partial Public Class usrViewGeneric
 
             EditingActive = False
         Catch ex As System.Exception
+            EditingActive = False
             LogError.Write(ex, "ActivityEdit")
         End Try
     End Sub
@@ -187,6 +188,7 @@ Partial Public Class usrViewGeneric
                     Next
                 Catch ex As System.Exception
                     LogError.Write(ex, "Erase_Multiple_Activities_Click:DeleteActivity")
+                    MessageBox.Show("Not all activities could be erased.", "I-Tasks/Activities", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
 
                 HostFramework.Activities.ResumeNotification()
@@ -194,6 +196,7 @@ Partial Public Class usrViewGeneric
                 Me.AddHostAppplicationHandlers()
 
                 If oProgressBar.Visible Then oProgressBar.Visible = False
+                oProgressBar.Dispose()
                 RefreshList()
             End If
         Catch ex As System.Exception
@@ -213,6 +216,7 @@ Partial Public Class usrViewGeneric
             oActivity = GetActivity(usrGridExGeneric.GridEX.GetRow)
             If Not oActivity Is Nothing Then
                 Me.RemoveHostAppplicationHandlers()
+                Try
 
                 AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
 
@@ -236,7 +240,9 @@ Partial Public Class usrViewGeneric
 
                     End If
                 End If
-                Me.AddHostAppplicationHandlers()
+                Finally
+                    Me.AddHostAppplicationHandlers()
+                End Try
             End If
         Else
             ' The array is sized from one call and filled from a second, so both calls must
@@ -252,12 +258,15 @@ Partial Public Class usrViewGeneric
             ' ClearActivities.
             OActvivityList2 = Gallanex.Common.Classes.Activities.GetActivitiesByGuids(HostFramework, guids, True)
             RemoveHostAppplicationHandlers()
+            Try
 
             AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
 
             Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, OActvivityList2)
 
-            AddHostAppplicationHandlers()
+            Finally
+                AddHostAppplicationHandlers()
+            End Try
             RefreshList()
         End If
     End Sub
@@ -389,7 +398,7 @@ Partial Public Class usrViewGeneric
                             oCustomSubEntitynew = Gallanex.Common.Classes.CustomSubEntityRelations.setActivityExtenedEntity(HostApplication, HostFramework, EntityDataMode, EntityManagerExtended, HostFramework.Contacts.GetContactAsContactList(HostFramework.Contacts.GetMyRecord), oDuplicateActivity, EntityManagerExtended, EntityManagerRelation)
                             If Not oCustomSubEntitynew Is Nothing Then
                                 oCustomSubEntitynew.Update()
-                                oRowExtendedEntity = Gallanex.Common.Classes.CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, EntityManagerRelation, GetActivityListSelected(True).Item(0).ActivityId, ACTTableName.Activity.ToString, oCustomSubEntitynew.ID, GALLANEX_EXTENDED_ACTIVITY, True)
+                                oRowExtendedEntity = Gallanex.Common.Classes.CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, EntityManagerRelation, oDuplicateActivity.ActivityId, ACTTableName.Activity.ToString, oCustomSubEntitynew.ID, GALLANEX_EXTENDED_ACTIVITY, True)
 
                             End If
                         Else
@@ -397,10 +406,10 @@ Partial Public Class usrViewGeneric
                         End If
 
                         If oCustomSubEntitynew Is Nothing Then
-                            oCustomSubEntitynew = Gallanex.Common.Classes.CustomSubEntityRelations.setActivityExtenedEntity(HostApplication, HostFramework, EntityDataMode, EntityManagerExtended, HostFramework.Contacts.GetContactAsContactList(HostFramework.Contacts.GetMyRecord), GetActivityListSelected(True).Item(0), EntityManagerExtended, EntityManagerRelation)
+                            oCustomSubEntitynew = Gallanex.Common.Classes.CustomSubEntityRelations.setActivityExtenedEntity(HostApplication, HostFramework, EntityDataMode, EntityManagerExtended, HostFramework.Contacts.GetContactAsContactList(HostFramework.Contacts.GetMyRecord), oDuplicateActivity, EntityManagerExtended, EntityManagerRelation)
                             If Not oCustomSubEntitynew Is Nothing Then
                                 oCustomSubEntitynew.Update()
-                                oRowExtendedEntity = Gallanex.Common.Classes.CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, EntityManagerRelation, GetActivityListSelected(True).Item(0).ActivityId, ACTTableName.Activity.ToString, oCustomSubEntitynew.ID, GALLANEX_EXTENDED_ACTIVITY, True)
+                                oRowExtendedEntity = Gallanex.Common.Classes.CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, EntityManagerRelation, oDuplicateActivity.ActivityId, ACTTableName.Activity.ToString, oCustomSubEntitynew.ID, GALLANEX_EXTENDED_ACTIVITY, True)
 
                             End If
                         End If

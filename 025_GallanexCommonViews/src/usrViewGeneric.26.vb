@@ -573,6 +573,7 @@ Partial Public Class usrViewGeneric
             End If
 
         Catch ex As Exception
+            Me.EditingActive = False
             LogError.Write(ex, "ActivityEdit")
         End Try
 

@@ -97,6 +97,7 @@ Partial Public Class usrViewGeneric
 
                 Catch ex As Exception
                     LogError.Write(ex, "Erase_Multiple_Activities_Click:DeleteActivity")
+                    MessageBox.Show("Not all activities could be erased.", "Impact - Task List Plus", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
 
                 ' Resume notification.
@@ -105,10 +106,11 @@ Partial Public Class usrViewGeneric
                 ' Host application event notifications.
                 AddHostAppplicationHandlers()
 
-                ' The progress bar is only hidden here, and only if it was shown.
+                ' The progress bar is hidden if it was shown, and released.
                 If oProgressBar.Visible Then
                     oProgressBar.Visible = False
                 End If
+                oProgressBar.Dispose()
 
                 ' Update the list view list.
                 RefreshList()
@@ -136,6 +138,7 @@ Partial Public Class usrViewGeneric
 
                 ' Remove the event handlers.
                 RemoveHostAppplicationHandlers()
+                Try
 
                 ' Routine to receive the event notifications from the activities.
                 AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
@@ -161,8 +164,10 @@ Partial Public Class usrViewGeneric
                     End If
                 End If
 
-                ' Host application event notifications.
-                AddHostAppplicationHandlers()
+                Finally
+                    ' Host application event notifications.
+                    AddHostAppplicationHandlers()
+                End Try
 
             End If
 
@@ -186,14 +191,17 @@ Partial Public Class usrViewGeneric
 
             ' Remove the event handlers.
             RemoveHostAppplicationHandlers()
+            Try
 
             ' Routine to receive the event notifications from the activities.
             AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
 
             Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, oActivitiesToClear)
 
-            ' Host application event notifications.
-            AddHostAppplicationHandlers()
+            Finally
+                ' Host application event notifications.
+                AddHostAppplicationHandlers()
+            End Try
 
             ' Update the ListView.
             RefreshList()
