@@ -236,9 +236,13 @@ Partial Public Class usrViewGeneric
             ' Host handlers are detached while the modal dialog is open and attached again after
             ' it closes.
             RemoveHostAppplicationHandlers()
-            Dim adlg As New frmActivitesMultiple(HostApplication, HostFramework)
-            adlg.ShowDialog()
-            AddHostAppplicationHandlers()
+            Try
+                Using adlg As New frmActivitesMultiple(HostApplication, HostFramework)
+                    adlg.ShowDialog()
+                End Using
+            Finally
+                AddHostAppplicationHandlers()
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "bbScheduleMultiple_Click")
         End Try
@@ -454,6 +458,7 @@ Partial Public Class usrViewGeneric
                     Dim oContactList As ContactList = Nothing
                     If Not ctlContact Is Nothing Then
                         If ctlContact.GetContactSelected Is Nothing Then
+                            oContactList = HostApplication.ApplicationState.CurrentOpportunity.GetContacts(Nothing)
                         Else
                             oContactList = ctlContact.GetContactListSelected(True)
                         End If

@@ -634,12 +634,13 @@ Partial Public Class usrViewGeneric
 			' whatever the dialog returned.
 			RemoveHostAppplicationHandlers()
 
-			Dim f As New frmActivitesMultiple(HostApplication, HostFramework)
-
-			f.ShowDialog()
-			f.Dispose()
-
-			AddHostAppplicationHandlers()
+			Try
+				Using f As New frmActivitesMultiple(HostApplication, HostFramework)
+					f.ShowDialog()
+				End Using
+			Finally
+				AddHostAppplicationHandlers()
+			End Try
 
 			RefreshList()
 
