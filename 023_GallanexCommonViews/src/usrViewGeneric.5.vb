@@ -148,7 +148,7 @@ Partial Public Class usrViewGeneric
 
                                     ElseIf (value1.ToUpper = "TOMORROW" OrElse value1.ToUpper = "TO" OrElse value1.ToUpper = "+1") Then
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(2).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                     ElseIf (value1.ToUpper = "PAST" OrElse value1.ToUpper = "P" OrElse value1.ToUpper = "-") Then
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
@@ -176,14 +176,14 @@ Partial Public Class usrViewGeneric
 
                                     ElseIf (value1.ToUpper.Startswith("-")) Then
                                         ' Both the "-" and "+" prefixes take their day offset from
-                                        ' StripNonNumeric on the whole text, and both always use
-                                        ' today as the upper bound.
+                                        ' StripNonNumeric on the whole text. The "-" prefix uses
+                                        ' today as the upper bound and the "+" prefix as the lower.
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(Convert.ToDecimal(Common.Utilities.Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
                                     ElseIf (value1.ToUpper.Startswith("+")) Then
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(Convert.ToDecimal(Common.Utilities.Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(Convert.ToDecimal(Common.Utilities.Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
                                         ' Check if they entered a number e.g. "20"
                                     ElseIf IsNumeric(value1) Then
@@ -246,7 +246,7 @@ Partial Public Class usrViewGeneric
                                     ' AnnualEvent fields go to Case Else.
                                     If (value1.ToUpper = "TODAY" OrElse value1.ToUpper = "T" OrElse value1.ToUpper = "0") Then
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
 
                                     ElseIf (value1.ToUpper = "YESTERDAY" OrElse value1.ToUpper = "Y" OrElse value1.ToUpper = "-1") Then
@@ -275,8 +275,8 @@ Partial Public Class usrViewGeneric
                                         cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
                                     ElseIf (value1.ToUpper.Startswith("+")) Then
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(Convert.ToDecimal(Common.Utilities.Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
-                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                        cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(Convert.ToDecimal(Common.Utilities.Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
                                         ' Check if they entered a number e.g. "20"
                                     ElseIf IsNumeric(value1) Then
@@ -323,7 +323,7 @@ Partial Public Class usrViewGeneric
                                     End If
 
                                 Case Else
-                                    cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.Equals, value1, value2))
+                                    cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.Equals, value1, Act.Framework.Lookups.ValueEnum.Constant))
                             End Select
                         End If
                     End If
@@ -346,7 +346,7 @@ Partial Public Class usrViewGeneric
                                         ' number test.
                                         Select Case value1.ToUpper
                                             Case "TODAY"
-                                                cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                                cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                             Case "YESTERDAY"
                                                 cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                                 cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
@@ -429,7 +429,7 @@ Partial Public Class usrViewGeneric
                                     Else
                                         Select Case value1.ToUpper
                                             Case "TODAY"
-                                                cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
+                                                cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, (Now().Date).AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                             Case "YESTERDAY"
                                                 cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, (Now().Date).AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                                 cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.AND, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Now().Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
@@ -504,7 +504,7 @@ Partial Public Class usrViewGeneric
                                     ' AND. The first uses NONE and the second uses OR, and the
                                     ' pair opens and closes its own group. Date.Parse on value1
                                     ' throws for non-date text, which is logged and returns False.
-                                    cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.NONE, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, value1, Act.Framework.Lookups.ValueEnum.Constant))
+                                    cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.NONE, 1, 0, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrBefore, Date.Parse(value1.ToString).AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
                                     cListLookupCriteria.Add(New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.OR, 0, 1, itemCriteriaColumn, Act.Framework.Lookups.OperatorEnum.OnOrAfter, Date.Parse(value1.ToString).AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.Constant))
 
                                 Case Act.Framework.MetaData.DataTypeEnum.Boolean

@@ -219,11 +219,10 @@ Partial Public Class usrViewGeneric
 
                                             If (bSearchTomorrow = True) Then
 
-                                                ' Tomorrow spans today plus one to today plus two
-                                                ' days, e.g. run on the 10th it covers the 11th
-                                                ' through the 12th.
+                                                ' Tomorrow is the single day today plus one, e.g.
+                                                ' run on the 10th it covers the 11th.
                                                 cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
-                                                cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.AddDays(2).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                                cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                             Else
 
@@ -304,8 +303,8 @@ Partial Public Class usrViewGeneric
 
                                                                     Else
                                                                         If (value1.ToUpper.Startswith("+") = True) Then
-                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.AddDays(Convert.ToDecimal(Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
-                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.AddDays(Convert.ToDecimal(Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                                                         Else
 
@@ -397,7 +396,7 @@ Partial Public Class usrViewGeneric
                             Select Case actField.Column.DataType.DataTypeEnum
                                 ' Equal gives Double and Decimal fields the same keyword and date
                                 ' handling as date fields. The keyword bounds here differ from the
-                                ' Contains branch. TODAY ends at tomorrow's date, YESTERDAY ends
+                                ' Contains branch. YESTERDAY ends
                                 ' at today's date, TOMORROW is a single day, and PAST and FUTURE
                                 ' both include today. The two lists are kept separately, so a
                                 ' change to one does not carry over to the other.
@@ -419,7 +418,7 @@ Partial Public Class usrViewGeneric
                                     If (bSearchToday = True) Then
 
                                         cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
-                                        cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                        cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                     Else
 
@@ -511,8 +510,8 @@ Partial Public Class usrViewGeneric
 
                                                                     Else
                                                                         If (value1.ToUpper.Startswith("+") = True) Then
-                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.AddDays(Convert.ToDecimal(Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
-                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, Now.Date.AddDays(Convert.ToDecimal(Strings.StripNonNumeric(value1.ToString))).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                                                         Else
                                                                             If IsNumeric(value1) Then
@@ -585,9 +584,8 @@ Partial Public Class usrViewGeneric
                                     End If
 
                                 Case Else
-                                    ' value2 is passed as the extra argument; it is an empty
-                                    ' string unless a second value was given.
-                                    cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.Equal, value1, value2))
+                                    ' Other field types compare against the typed text.
+                                    cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.Equal, value1, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                             End Select
 
@@ -764,7 +762,7 @@ Partial Public Class usrViewGeneric
 
                                         ' Full keywords only, as in the IsGreater branch.
                                         If (cData = "TODAY") Then
-                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.LessThan, Now.Date.AddDays(1).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                            cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.LessThan, Now.Date.ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                         ElseIf (cData = "YESTERDAY") Then
                                             cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Now.Date.AddDays(-1).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
