@@ -32,12 +32,12 @@ Partial Public Class usrViewGeneric
         Try
             Dim oNewHist As History = Nothing
             oNewHist = HostApplication.ActFramework.Histories.CreateHistory()
-            ' The current contact always takes index 0; any contacts from the new history's list
+            ' The current contact always takes index 0; any contacts from the source history's list
             ' are appended after it.
             Dim aryContacts As Guid() = {New Guid(HostApplication.ApplicationState.CurrentContact.ID.ToString)}
             Dim dl As Integer = 1
-            If oNewHist.ContactList IsNot Nothing Then
-                For Each Contact As Act.Framework.Contacts.Contact In oNewHist.ContactList
+            If oHist.ContactList IsNot Nothing Then
+                For Each Contact As Act.Framework.Contacts.Contact In oHist.ContactList
                     ' ReDim Preserve sets the upper bound to dl, so the array grows by one element
                     ' per contact, e.g. one extra contact gives a length of 2.
                     ReDim Preserve aryContacts(dl)
@@ -113,15 +113,19 @@ Partial Public Class usrViewGeneric
                 ' EditingActive is True only while the note form is open.
                 EditingActive = True
                 Dim oEntryForm As frmRecordNote = New frmRecordNote(HostApplication, HostFramework, Preferences, oNote)
-                ' In DevEx mode the edit form takes the host window's size.
-                If CommonPlugin.PluginMode = GallanexEnumorators.PluginMode.DevEx Then
-                    oEntryForm.Width = HostApplication.Width
-                    oEntryForm.Height = HostApplication.Height
-                End If
-                If oEntryForm.ShowDialog() = DialogResult.OK Then
-                    RefreshList()
-                End If
-                EditingActive = False
+                Try
+                    ' In DevEx mode the edit form takes the host window's size.
+                    If CommonPlugin.PluginMode = GallanexEnumorators.PluginMode.DevEx Then
+                        oEntryForm.Width = HostApplication.Width
+                        oEntryForm.Height = HostApplication.Height
+                    End If
+                    If oEntryForm.ShowDialog() = DialogResult.OK Then
+                        RefreshList()
+                    End If
+                Finally
+                    EditingActive = False
+                    oEntryForm.Dispose()
+                End Try
             Else
                 MessageBox.Show("Note could not be found.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -142,9 +146,10 @@ Partial Public Class usrViewGeneric
                 ' Assembly and file load failures go to the detailed error form; anything else is
                 ' shown in a message box with the inner message first when there is one.
                 If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-                    Dim errError As New frmErrorVB(ex, "uibtnTest_Click")
-                    errError.TopMost = True
-                    errError.ShowDialog(HostApplication)
+                    Using errError As New frmErrorVB(ex, "DocumentAttach")
+                        errError.TopMost = True
+                        errError.ShowDialog(HostApplication)
+                    End Using
                 Else
                     If Not ex.InnerException Is Nothing Then
                         MessageBox.Show(ex.InnerException.Message & vbCr & vbCr & ex.Message, "Test", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -163,10 +168,10 @@ Partial Public Class usrViewGeneric
         Try
             ' The file path comes from the "DOCUMENT AttachmentFileName" column of the current
             ' row.
-            Dim AttachmentFileName As String = CType(Me.usrGridExGeneric.GridEX.GetRow.DataRow, DataRowView).Row("DOCUMENT AttachmentFileName")
+            Dim AttachmentFileName As String = Convert.ToString(CType(Me.usrGridExGeneric.GridEX.GetRow.DataRow, DataRowView).Row("DOCUMENT AttachmentFileName"))
 
             If AttachmentFileName IsNot Nothing Then
-                If System.IO.File.Exists(CType(Me.usrGridExGeneric.GridEX.GetRow.DataRow, DataRowView).Row("DOCUMENT AttachmentFileName")) Then
+                If System.IO.File.Exists(AttachmentFileName) Then
                     ' Process.Start opens the file with the application associated with its type.
                     Process.Start(AttachmentFileName)
                 Else
@@ -194,6 +199,7 @@ Partial Public Class usrViewGeneric
                             Dim oHistory As History = GetDocument(usrGridExGeneric.GridEX.GetRow)
                             HostFramework.Histories.DeleteHistory(oHistory)
                             RefreshList()
+                            Return True
                         Else
                             Return False
                         End If
@@ -258,6 +264,7 @@ Partial Public Class usrViewGeneric
                             Dim oNote As Note = GetNote(usrGridExGeneric.GridEX.GetRow)
                             HostFramework.Notes.DeleteNote(oNote)
                             RefreshList()
+                            Return True
                         Else
                             Return False
                         End If
@@ -395,8 +402,8 @@ Partial Public Class usrViewGeneric
 
     Private Sub SavePreferencesEntityMessage(ByVal lDisplayMessge As Boolean)
         Try
-            ' The confirmation is shown only when the save succeeded.
-            If SavePreferences() Then
+            ' The confirmation is shown only when requested and the save succeeded.
+            If SavePreferences() AndAlso lDisplayMessge Then
                 If SplitContainerGetViewMode() = GallanexEnumorators.SplitterMode.BothView Then
                     ' The layout name is the file name without the entity prefix and the ".Layout"
                     ' suffix, e.g. "Contacts.Sales.Layout" with EntityName "Contacts" shows

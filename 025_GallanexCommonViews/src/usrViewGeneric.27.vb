@@ -430,6 +430,7 @@ Partial Public Class usrViewGeneric
 
                             ' Update the ListView.
                             RefreshList()
+                            Return True
                         Else
                             Return False
                         End If
@@ -532,6 +533,7 @@ Partial Public Class usrViewGeneric
                 ' EditingActive is True only while the modal note dialog is open.
                 EditingActive = True
                 Dim frmNoteEdit As New Gallanex.Common.Views.frmRecordNote(HostApplication, HostFramework, Preferences, oNote)
+                Try
 
                 If frmNoteEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
@@ -539,7 +541,10 @@ Partial Public Class usrViewGeneric
                     RefreshList()
 
                 End If
-                EditingActive = False
+                Finally
+                    EditingActive = False
+                    frmNoteEdit.Dispose()
+                End Try
             Else
 
                 MessageBox.Show("Note could not be found.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -569,6 +574,7 @@ Partial Public Class usrViewGeneric
 
                             ' Update the ListView.
                             RefreshList()
+                            Return True
                         Else
                             Return False
                         End If
@@ -706,9 +712,9 @@ Partial Public Class usrViewGeneric
     End Sub
 
     Private Sub SavePreferencesEntityMessage(ByVal lDisplayMessge As Boolean)
-        ' The confirmation appears only when SavePreferences returns True. The file name shown
-        ' depends on whether the splitter is in double view.
-        If SavePreferences() Then
+        ' The confirmation appears only when asked for and SavePreferences returns True. The
+        ' file name shown depends on whether the splitter is in double view.
+        If SavePreferences() AndAlso lDisplayMessge Then
             If SplitContainerGetViewMode() = SplitterMode.DoubleView Then
                 ' The layout name is the file name with every occurrence of the entity name plus a
                 ' dot, and of ".Layout", removed. For example, "Contacts.MyView.Layout" with
