@@ -120,7 +120,7 @@ Partial Public Class usrViewGeneric
 						Next
 						For Each oFs As ProductFieldDescriptor In HostFramework.Products.GetFieldDescriptors
 							If HostFramework.PickLists.GetPickList(oFs) IsNot Nothing Then
-								cboFilterPickLists1.Items.Add(New ObjectNamed(HostFramework.PickLists.GetPickList(oFs).Name, IIf(oFs.DisplayName = Nothing, oFs.DisplayName, oFs.DisplayName)))
+								cboFilterPickLists1.Items.Add(New ObjectNamed(HostFramework.PickLists.GetPickList(oFs).Name, IIf(oFs.DisplayName = Nothing, oFs.Alias, oFs.DisplayName)))
 							End If
 						Next
 
