@@ -330,7 +330,7 @@ Partial Public Class usrViewGeneric
         Try
             ' The dialog gets the same host, table, entity name and preference folder this view
             ' uses, so filters it saves are the ones LoadPreferences reads back.
-            Dim objFilters As New frmOpenFilters(HostApplication, HostFramework, EntityViewMode, EntityTabMode, HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartUpDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName, ApplicationMode)
+            Using objFilters As New frmOpenFilters(HostApplication, HostFramework, EntityViewMode, EntityTabMode, HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartUpDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName, ApplicationMode)
 
             If objFilters.ShowDialog = DialogResult.OK Then
                 objFilters.Hide()
@@ -341,6 +341,7 @@ Partial Public Class usrViewGeneric
                 RefreshList()
                 Return DialogResult.OK
             End If
+            End Using
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "OpenFilters")
         End Try

@@ -42,7 +42,7 @@ Partial Public Class usrViewGeneric
 
   Public Function OpenDashboardFilters() As DialogResult
     Try
-      Dim frm As frmOpenFilters = New frmOpenFilters(HostApplication, HostFramework, _
+      Using frm As frmOpenFilters = New frmOpenFilters(HostApplication, HostFramework, _
                                      EntityViewMode, EntityTabMode, HostApplicationType, HostTableName, _
                                  EntityName, Preferences, RuntimeMode, StartUpDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName)
       If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
@@ -59,6 +59,7 @@ Partial Public Class usrViewGeneric
         ' DialogResult.None.
         Return Windows.Forms.DialogResult.OK
       End If
+      End Using
     Catch ex As Exception
       LogError.Write(ex, "OpenFilters")
     End Try
