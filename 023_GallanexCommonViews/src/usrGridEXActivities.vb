@@ -1029,7 +1029,6 @@ Public Class usrGridEXActivities
         vCurrent.Update()
       End If
 
-      Me.UsrViewTaskList.SkipRefresh = False
 
     Catch ex As Exception
       LogError.Write(ex, "GridExActivities_CellUpdated")
@@ -1103,7 +1102,6 @@ Public Class usrGridEXActivities
 
       End If
 
-      Me.UsrViewTaskList.SkipRefresh = False
 
     Catch ex As Exception
       LogError.Write(ex, "GridExActivities_CellValueChanged")

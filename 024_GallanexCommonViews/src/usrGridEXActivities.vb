@@ -865,7 +865,6 @@ Public Class usrGridEXActivities
                 a.Update()
 
             End If
-            Me.UsrViewTaskList.SkipRefresh = False
 
         Catch ex As Exception
             LogError.Write(ex, "GridExActivities_CellUpdated")
@@ -931,7 +930,6 @@ Public Class usrGridEXActivities
                 Me.UsrViewTaskList.RefreshTaskListPlus()
             End If
 
-            Me.UsrViewTaskList.SkipRefresh = False
         Catch ex As Exception
             LogError.Write(ex, "GridExActivities_CellValueChanged")
         Finally

@@ -785,7 +785,6 @@ Partial Public Class usrGridEXActivities
                     activity.Update()
 
                 End If
-                Me.UsrViewTaskList.SkipRefresh = False
 
             Catch ex As System.Exception
                 LogError.Write(ex, "GridExActivities_CellUpdated")
@@ -852,7 +851,6 @@ Partial Public Class usrGridEXActivities
                     Me.UsrViewTaskList.SkipRefresh = False
                     Me.UsrViewTaskList.RefreshTaskListPlus()
                 End If
-                Me.UsrViewTaskList.SkipRefresh = False
             Catch ex As System.Exception
                 LogError.Write(ex, "GridExActivities_CellValueChanged")
             Finally
