@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports Gallanex.Common.Views
 Imports Gallanex.Common.Utilities
@@ -19,10 +18,7 @@ Public Class GenericViewMends3Tests
         Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Using form As New Form
-                Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
-                Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
-                Dim View As New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
-                                               Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty)
+                Dim View As usrViewGeneric = GenericViewTests.NewView(App, Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact")
                 form.Controls.Add(View)
                 form.Show()
                 View.RefreshList(True)

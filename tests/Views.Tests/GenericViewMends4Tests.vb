@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports Gallanex.Common.Views
 Imports Gallanex.Common.Utilities
@@ -10,13 +9,6 @@ Imports Xunit
 ''' </summary>
 Public Class GenericViewMends4Tests
 
-    Private Shared Function NewView(ByVal App As Act.UI.ActApplication, ByVal Table As Gallanex.Common.Classes.ACTData.ACTTableName, ByVal Name As String) As usrViewGeneric
-        Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
-        Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
-        Return New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
-                                  Table, Name, Preferences, True, String.Empty, String.Empty, String.Empty)
-    End Function
-
     ''' <summary>
     ''' In the task view, away from UTC, "Today and Last 7 days" takes the same (universal) time basis as
     ''' "Today and Last 30 days": it ends where that one ends and starts 23 days after it.
@@ -26,7 +18,7 @@ Public Class GenericViewMends4Tests
         Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Using form As New Form
-                Dim View As usrViewGeneric = NewView(App, Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact")
+                Dim View As usrViewGeneric = GenericViewTests.NewView(App, Gallanex.Common.Classes.ACTData.ACTTableName.CONTACT, "Contact")
                 form.Controls.Add(View)
                 form.Show()
                 View.RefreshList(True)

@@ -24,6 +24,13 @@ Public Class GenericViewTests
         Return App
     End Function
 
+    Friend Shared Function NewView(ByVal App As Act.UI.ActApplication, ByVal Table As Gallanex.Common.Classes.ACTData.ACTTableName, ByVal Name As String) As usrViewGeneric
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"
+        Dim Preferences As New Gallanex.Common.Classes.Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
+        Return New usrViewGeneric(App, App.ActFramework, GallanexEnumorators.EntityViewMode.ViewAndLink, GallanexEnumorators.EntityTabMode.Linked, GallanexEnumorators.HostApplicationType.PlugIn,
+                                  Table, Name, Preferences, True, String.Empty, String.Empty, String.Empty)
+    End Function
+
     <Fact>
     Public Sub ContactViewListsTheDatabaseUsersInItsUserFilter()
         Dim App As Act.UI.ActApplication = LogOn()
