@@ -25,7 +25,9 @@ Public Class usrTimeLine
     Private ProjectImage As Drawing.Image
 
     Private xPictureSize As Integer = 22
-    Private xBotTextOffset As Integer = 0
+    ' The subject rectangle is raised 18 px. Because the text is bottom-aligned, this lifts it
+    ' above the comments line.
+    Private xBotTextOffset As Integer = -18
     Private ypictOffset As Integer = 0
     Private xTopTextOffset As Integer = -2
     Private xImagetOffset As Integer = 4
@@ -272,28 +274,20 @@ Public Class usrTimeLine
             lDrawNextIcon = False
             lDrawPreviousIcon = False
             If TypeOf e.Item.Tag Is Act.Framework.Activities.Activity Then
-                ' The subject is raised above the comments line, as on project cards.
-                xBotTextOffset = -18
                 ' Places the arrow icons near the bottom of the row. With RowHeight 30 this gives
                 ' 8, and adding yImagetOffset 4 puts the arrow 12 px below the card top.
                 ypictOffset = Me.timeLine1.RowHeight - 22
             Else
                 If Not ProjectImage Is Nothing Then
-                    ' For project cards with an image, the subject rectangle is raised 18 px.
-                    ' Because the text is bottom-aligned, this lifts it above the comments line.
-                    xBotTextOffset = -18
                     ypictOffset = Me.timeLine1.RowHeight - 22
                 Else
-                    xBotTextOffset = -18
                     ypictOffset = 0
                 End If
             End If
             e.PaintBackground()
             ' Width and height are reduced by 1 so the 1 px border stays inside e.Bounds and is
             ' not clipped on the right and bottom edges.
-            Using borderPen As New Pen(Color.Gray, 1)
-                DrawRoundRect(e.Graphics, borderPen, e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
-            End Using
+            DrawRoundRect(e.Graphics, Pens.Gray, e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
             Dim format As StringFormat
             format = New StringFormat
             format.LineAlignment = StringAlignment.Far

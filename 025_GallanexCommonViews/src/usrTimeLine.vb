@@ -13,7 +13,7 @@ Public Class usrTimeLine
     Friend UsrViewCalendar As UsrViewCalendar
     Dim ProjectImage As Image
     Dim xPictureSize As Integer = 22 'standard picture size
-    Dim xBotTextOffset As Integer = 0  'offset for bottom text
+    Dim xBotTextOffset As Integer = -18  'offset for bottom text: the subject is raised above the comments line
     Dim ypictOffset As Integer = 0
     Dim xTopTextOffset As Integer = -2 'offset for top text
     Dim xImagetOffset As Integer = 4  'offset for picture from left
@@ -269,8 +269,6 @@ Public Class usrTimeLine
             lDrawPreviousIcon = False
             If TypeOf e.Item.Tag Is Activity Then
                 'Row Height and icon size are always fixed
-                ' The subject is raised above the comments line, as on project cards.
-                xBotTextOffset = -18
                 ' The icons are 22 pixels, so this puts the arrow icons at the bottom of the row.
                 ' With the default RowHeight of 30 the offset is 8.
                 ypictOffset = timeLine1.RowHeight - 22  ' row height & image size
@@ -278,10 +276,8 @@ Public Class usrTimeLine
                 'Row Height and icon size are always fixed
                 If ProjectImage Is Nothing = False Then
                     'offsets when project image included for gantt
-                    xBotTextOffset = -18
                     ypictOffset = timeLine1.RowHeight - 22  ' row height & image size
                 Else
-                    xBotTextOffset = -18
                     ypictOffset = 0
                 End If
 
@@ -291,11 +287,9 @@ Public Class usrTimeLine
             e.PaintBackground()
 
             ' Width and height are reduced by 1 so the 1-pixel pen stays inside the bar's bounds.
-            Using borderPen As New Pen(Color.Gray, 1)
-                DrawRoundRect(e.Graphics, _
-                 borderPen, _
-                 e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
-            End Using
+            DrawRoundRect(e.Graphics, _
+             Pens.Gray, _
+             e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1, 4)
             'setup string format to contain an Ellipsis when cut off
             Dim stringFormat As New StringFormat()
             ' Far alignment puts the text at the bottom of its rectangle. The Y offsets below move
