@@ -390,15 +390,7 @@ Partial Public Class usrNavLookupRadius
 
                     ' The slider value is converted from the set unit to miles, then to degrees
                     ' on each side of the current contact.
-                    Dim RadiusMiles As Double
-                    Select Case CultureDistanceUnit
-                        Case GallanexEnumorators.DistanceUnit.Kilometers
-                            RadiusMiles = DistanceUnit / 1.609344
-                        Case GallanexEnumorators.DistanceUnit.NautMiles
-                            RadiusMiles = DistanceUnit * 1.150779
-                        Case Else
-                            RadiusMiles = DistanceUnit
-                    End Select
+                    Dim RadiusMiles As Double = GetRadiusMiles(DistanceUnit)
                     Dim North As Double = Latitude + RadiusMiles / MilesPerDegLat
                     Dim South As Double = Latitude - RadiusMiles / MilesPerDegLat
 
@@ -459,6 +451,20 @@ Partial Public Class usrNavLookupRadius
 
     Public Function GetMilesPerDegree(ByVal Latitude As Double) As Double
         Return MilesPerDegLat * Math.Cos(Latitude * PiDiv180)
+    End Function
+
+    ''' <summary>
+    ''' A slider distance in the set unit (CultureDistanceUnit), in miles.
+    ''' </summary>
+    Private Function GetRadiusMiles(ByVal Distance As Double) As Double
+        Select Case CultureDistanceUnit
+            Case GallanexEnumorators.DistanceUnit.Kilometers
+                Return Distance / 1.609344
+            Case GallanexEnumorators.DistanceUnit.NautMiles, GallanexEnumorators.DistanceUnit.nautical_miles
+                Return Distance * 1.150779
+            Case Else
+                Return Distance
+        End Select
     End Function
 
     ''' <summary>

@@ -357,9 +357,7 @@ Partial Public Class usrNavLookupRadius
                     ' The slider value is converted from the set unit to miles ("0" is miles),
                     ' then to degrees: the miles of a degree of latitude, and of a degree of
                     ' longitude at this latitude.
-                    Dim RadiusMiles As Double = lDistanceIncrement
-                    If CultureDistanceUnit = GallanexEnumorators.DistanceUnit.kilometers Then RadiusMiles = lDistanceIncrement / 1.609344
-                    If CultureDistanceUnit = GallanexEnumorators.DistanceUnit.nautical_miles Then RadiusMiles = lDistanceIncrement * 1.150779
+                    Dim RadiusMiles As Double = GetRadiusMiles(lDistanceIncrement)
                     Dim NorthKMRadiusLat As Double = cLatitude + RadiusMiles / MilesPerDegLat
                     Dim SouthKMRadiusLat As Double = cLatitude - RadiusMiles / MilesPerDegLat
 

@@ -209,12 +209,6 @@ Partial Public Class usrNavLookupRadius
     ''' </summary>
     Private Const MilesPerDegLat As Double = 69.04
     ''' <summary>
-    ''' A degree of longitude spans this distance only at the equator and shrinks with the cosine of
-    ''' the latitude. At 60 degrees it is about half, roughly 34.56 miles, so applying this figure
-    ''' unscaled overstates east-west distances away from the equator.
-    ''' </summary>
-    Private Const MilesPerDegLong As Double = 69.11
-    ''' <summary>
     ''' Multiplying a central angle in radians by this radius gives a distance in miles; an angle of
     ''' 0.01 radians spans about 39.63 miles. Results in kilometres need a different radius or a
     ''' conversion, since this value is in miles.
