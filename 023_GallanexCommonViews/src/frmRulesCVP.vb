@@ -181,15 +181,7 @@ Public Class frmRulesCVP
             End If
 
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
-            If cColorRule.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Between OrElse cColorRule.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.NotBetween Then
-                TxtValue2.Visible = True
-                txtValue1.Width = 84
-                twoValues = True
-            Else
-                TxtValue2.Visible = False
-                txtValue1.Width = 168
-                twoValues = False
-            End If
+            ShowValueBoxes(cColorRule.ConditionOperator)
 
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
@@ -997,24 +989,32 @@ Public Class frmRulesCVP
     Private Sub cmbCondition_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
             If Not cmbCondition.SelectedItem Is Nothing Then
-                Select Case CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator)
-                    ' Between and NotBetween show the second value box and halve the first. Width
-                    ' 84 from x=84 ends at 168, leaving a 4-pixel gap before TxtValue2 at x=172.
-                    Case Janus.Windows.GridEX.ConditionOperator.Between, Janus.Windows.GridEX.ConditionOperator.NotBetween
-                        TxtValue2.Visible = True
-                        txtValue1.Width = 84
-                        twoValues = True
-                    Case Else
-                        TxtValue2.Visible = False
-                        txtValue1.Width = 168
-                        twoValues = False
-                End Select
+                ShowValueBoxes(CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator))
             End If
             IsDirty = True
         Catch ex As Exception
             LogError.Write(ex, "cmbCondition_SelectedIndexChanged")
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the second value box for Between and NotBetween, and sets twoValues, for the chosen
+    ''' operator: from cmbCondition's handler and from LoadColorRule.
+    ''' </summary>
+    Private Sub ShowValueBoxes(ByVal Condition As Janus.Windows.GridEX.ConditionOperator)
+        Select Case Condition
+            ' Between and NotBetween show the second value box and halve the first. Width
+            ' 84 from x=84 ends at 168, leaving a 4-pixel gap before TxtValue2 at x=172.
+            Case Janus.Windows.GridEX.ConditionOperator.Between, Janus.Windows.GridEX.ConditionOperator.NotBetween
+                TxtValue2.Visible = True
+                txtValue1.Width = 84
+                twoValues = True
+            Case Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+        End Select
     End Sub
 
     ''' <summary>

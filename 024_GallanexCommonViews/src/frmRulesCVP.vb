@@ -221,15 +221,7 @@ Public Class frmRulesCVP
             ' cmbCondition holds boxed enum values from PopulateEnumCombo, so assigning the
             ' enum value selects the matching item by equality.
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
-            If cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween Then
-                TxtValue2.Visible = True
-                txtValue1.Width = 84
-                twoValues = True
-            Else
-                TxtValue2.Visible = False
-                txtValue1.Width = 168
-                twoValues = False
-            End If
+            ShowValueBoxes(cColorRule.ConditionOperator)
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
             txtValue1.Text = cColorRule.Value1
@@ -972,18 +964,7 @@ Public Class frmRulesCVP
             If Not cmbCondition.SelectedItem Is Nothing Then
                 ' Between and NotBetween need a second value box; 84 is half of the single-box
                 ' width of 168.
-                Select Case CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator)
-                    Case Janus.Windows.GridEX.ConditionOperator.Between, Janus.Windows.GridEX.ConditionOperator.NotBetween
-                        TxtValue2.Visible = True
-                        txtValue1.Width = 84
-                        ' twoValues decides in SaveColorRule whether Value2 is parsed or
-                        ' cleared.
-                        twoValues = True
-                    Case Else
-                        TxtValue2.Visible = False
-                        txtValue1.Width = 168
-                        twoValues = False
-                End Select
+                ShowValueBoxes(CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator))
 
             End If
 
@@ -993,6 +974,25 @@ Public Class frmRulesCVP
             LogError.Write(ex, "cmbCondition_SelectedIndexChanged")
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the second value box for Between and NotBetween, and sets twoValues, for the chosen
+    ''' operator: from cmbCondition's handler and from LoadColorRule.
+    ''' </summary>
+    Private Sub ShowValueBoxes(ByVal Condition As Janus.Windows.GridEX.ConditionOperator)
+        Select Case Condition
+            Case Janus.Windows.GridEX.ConditionOperator.Between, Janus.Windows.GridEX.ConditionOperator.NotBetween
+                TxtValue2.Visible = True
+                txtValue1.Width = 84
+                ' twoValues decides in SaveColorRule whether Value2 is parsed or
+                ' cleared.
+                twoValues = True
+            Case Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+        End Select
     End Sub
 
     Private Sub cmbFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -192,15 +192,7 @@ Public Class frmRulesCVP
 
 
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
-            If cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween Then
-                TxtValue2.Visible = True
-                txtValue1.Width = 84
-                twoValues = True
-            Else
-                TxtValue2.Visible = False
-                txtValue1.Width = 168
-                twoValues = False
-            End If
+            ShowValueBoxes(cColorRule.ConditionOperator)
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
 
@@ -968,29 +960,37 @@ Public Class frmRulesCVP
     End Sub
 
     ''' <summary>
-    ''' twoValues and the visibility of TxtValue2 change here and in LoadColorRule, which sets
-    ''' cmbCondition with this handler detached.
+    ''' twoValues and the visibility of TxtValue2 change in ShowValueBoxes, from here and from
+    ''' LoadColorRule, which sets cmbCondition with this handler detached.
     ''' </summary>
     Private Sub cmbCondition_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If cmbCondition.SelectedItem IsNot Nothing Then
-                Select Case CType(cmbCondition.SelectedItem, ConditionOperator)
-                    Case ConditionOperator.Between, ConditionOperator.NotBetween
-                        TxtValue2.Visible = True
-                        ' A width of 84 at x=84 ends txtValue1 at x=168, 4 px left of TxtValue2 at
-                        ' x=172.
-                        txtValue1.Width = 84
-                        twoValues = True
-                    Case Else
-                        TxtValue2.Visible = False
-                        txtValue1.Width = 168
-                        twoValues = False
-                End Select
+                ShowValueBoxes(CType(cmbCondition.SelectedItem, ConditionOperator))
             End If
             Me.IsDirty = True
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "cmbCondition_SelectedIndexChanged")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the second value box for Between and NotBetween, and sets twoValues, for the chosen
+    ''' operator: from cmbCondition's handler and from LoadColorRule.
+    ''' </summary>
+    Private Sub ShowValueBoxes(ByVal Condition As ConditionOperator)
+        Select Case Condition
+            Case ConditionOperator.Between, ConditionOperator.NotBetween
+                TxtValue2.Visible = True
+                ' A width of 84 at x=84 ends txtValue1 at x=168, 4 px left of TxtValue2 at
+                ' x=172.
+                txtValue1.Width = 84
+                twoValues = True
+            Case Else
+                TxtValue2.Visible = False
+                txtValue1.Width = 168
+                twoValues = False
+        End Select
     End Sub
 
     Private Sub cmbFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
