@@ -14,13 +14,12 @@ Public Class RadiusLookupTests
     <Fact>
     Public Sub TheRadiusAroundASamplePostalCodeListsTheContactsWithinIt()
         ' Alex Reed (62701) is the current contact; Dana Moss (62703) is a few miles off, the others far away.
-        Assert.Equal(New String() {"Dana Moss"}, RadiusShown(String.Empty, Sub(Data)
-                                                                             End Sub, 1))
+        Assert.Equal(New String() {"Dana Moss"}, RadiusShown(String.Empty, Nothing, 1))
     End Sub
 
     ''' <summary>
     ''' The contacts the radius panel lists around the current contact, sorted, once at least Rows are shown: the host's
-    ''' postal codes with the ExtraCodes lines (put back as they were after), the sample data as Edit leaves it.
+    ''' postal codes with the ExtraCodes lines (put back as they were after), the sample data as Edit (if any) leaves it.
     ''' </summary>
     Friend Shared Function RadiusShown(ByVal ExtraCodes As String, ByVal Edit As Action(Of XElement), ByVal Rows As Integer) As String()
         Dim Codes As String = Path.Combine("Plugins", "Gallanex Computing", "GeoCodes", "US_UnitedStateAmerica_Postcodes.csv")
@@ -30,12 +29,7 @@ Public Class RadiusLookupTests
         File.WriteAllText(Path.Combine(Application.StartupPath, Codes), File.ReadAllText(Path.Combine(Bin, Codes)) & ExtraCodes)
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "radius-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        Dim Data As XElement = XElement.Load(Path.Combine(Here, "sample.xml"))
-        Edit(Data)
-        Data.Save(Path.Combine(Folder, "sample.xml"))
-        Dim App As New Act.UI.ActApplication
-        App.Show()
-        App.Logon(Path.Combine(Folder, "sample.xml"), "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn(Edit)
         ' The user answers Yes to adding the geocoding fields (and OK to any other message).
         Dim Answers As New Timer With {.Interval = 150}
         AddHandler Answers.Tick, Sub()
