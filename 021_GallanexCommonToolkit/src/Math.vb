@@ -159,11 +159,7 @@ Public Class Math
                                 Continue For
                             End If
 
-                            If isTxtExpressionGood = True Then
-                                CalculateOnNavigation = objResults
-                            Else
-                                Return Nothing
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & ControlChars.Cr & ControlChars.Cr & "Formula   :    " & cRow("Formula").ToString & ControlChars.Cr & ControlChars.Cr & "Expression:    " & txtExpression, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -324,11 +320,7 @@ Public Class Math
                                 Continue For
                             End If
 
-                            If isTxtExpressionGood = True Then
-                                CalculateOnNavigation = objResults
-                            Else
-                                Return Nothing
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & ControlChars.Cr & ControlChars.Cr & "Formula   :    " & cRow("Formula").ToString & ControlChars.Cr & ControlChars.Cr & "Expression:    " & txtExpression, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -490,11 +482,7 @@ Public Class Math
                                 Continue For
                             End If
 
-                            If isTxtExpressionGood = True Then
-                                CalculateOnNavigation = objResults
-                            Else
-                                Return Nothing
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & ControlChars.Cr & ControlChars.Cr & "Formula   :    " & cRow("Formula").ToString & ControlChars.Cr & ControlChars.Cr & "Expression:    " & txtExpression, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -659,11 +647,7 @@ Public Class Math
                                 Continue For
                             End If
 
-                            If isTxtExpressionGood = True Then
-                                CalculateOnNavigation = objResults
-                            Else
-                                Return Nothing
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & ControlChars.Cr & ControlChars.Cr & "Formula   :    " & cRow("Formula").ToString & ControlChars.Cr & ControlChars.Cr & "Expression:    " & txtExpression, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -836,10 +820,6 @@ Public Class Math
 
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
 
-                                        ElseIf table.ToUpper = ACTData.GetTableName(ACTData.ACTTableName.Company) Or table.ToString.StartsWith("CUST_COMPANYTABLE") Then
-                                            isTxtExpressionGood = False
-                                            txtExpression = txtExpression.Replace("[" & f & "]", sValue)
-                                            Continue Do
                                         Else
                                             isTxtExpressionGood = False
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
@@ -1413,10 +1393,6 @@ Public Class Math
 
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
 
-                                        ElseIf table.ToUpper = ACTData.GetTableName(ACTData.ACTTableName.Company) Or table.ToString.StartsWith("CUST_COMPANYTABLE") Then
-                                            isTxtExpressionGood = False
-                                            txtExpression = txtExpression.Replace("[" & f & "]", sValue)
-                                            Continue Do
                                         Else
                                             isTxtExpressionGood = False
                                             txtExpression = txtExpression.Replace("[" & f & "]", sValue)
@@ -1620,14 +1596,7 @@ Public Class Math
                 Case CType(7, FieldDataType)
                     Try
                         If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                            Dim objValue As Integer = 0
-                            If objResults.GetType().ToString = "System.String" Then
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Int32" Then
-                                objValue = CType(objResults, Integer)
-                            Else
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
-                            End If
+                            Dim objValue As Integer = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentContact)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
@@ -1813,14 +1782,7 @@ Public Class Math
                 Case CType(7, FieldDataType)
                     Try
                         If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                            Dim objValue As Integer = 0
-                            If objResults.GetType().ToString = "System.String" Then
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Int32" Then
-                                objValue = CType(objResults, Integer)
-                            Else
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
-                            End If
+                            Dim objValue As Integer = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentCompany)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
@@ -2008,14 +1970,7 @@ Public Class Math
                 Case CType(7, FieldDataType)
                     Try
                         If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                            Dim objValue As Integer = 0
-                            If objResults.GetType().ToString = "System.String" Then
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Int32" Then
-                                objValue = CType(objResults, Integer)
-                            Else
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
-                            End If
+                            Dim objValue As Integer = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentGroup)) = objValue Then
                                 'Do nothing, Values are equal
                             Else
@@ -2214,14 +2169,7 @@ Public Class Math
                 Case CType(7, FieldDataType)
                     Try
                         If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                            Dim objValue As Integer = 0
-                            If objResults.GetType().ToString = "System.String" Then
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType().ToString = "System.Int32" Then
-                                objValue = CType(objResults, Integer)
-                            Else
-                                objValue = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
-                            End If
+                            Dim objValue As Integer = Convert.ToInt32(Decimal.Round(Convert.ToDecimal(objResults)))
                             If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) = objValue Then
                                 'Do nothing, Values are equal
                             Else

@@ -201,9 +201,7 @@ Public Class Math
                             Else
                                 Continue For
                             End If
-                            If bError = True Then
-                                CalculateOnNavigation = objResults
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             ' Evaluation and write-back errors are shown to the user, and the loop
@@ -366,9 +364,7 @@ Public Class Math
                             Else
                                 Continue For
                             End If
-                            If bError = True Then
-                                CalculateOnNavigation = objResults
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -524,9 +520,7 @@ Public Class Math
                             Else
                                 Continue For
                             End If
-                            If bError = True Then
-                                CalculateOnNavigation = objResults
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -681,9 +675,7 @@ Public Class Math
                             Else
                                 Continue For
                             End If
-                            If bError = True Then
-                                CalculateOnNavigation = objResults
-                            End If
+                            CalculateOnNavigation = objResults
 
                         Catch ex As Exception
                             System.Windows.Forms.MessageBox.Show("Error in formula." & Chr(13) & Chr(13) & "Formula   :    " & row.Item("Formula").ToString & Chr(13) & Chr(13) & "Expression:    " & sWork, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1646,16 +1638,9 @@ Public Class Math
             Case FieldDataType.Integer2
                 Try
                     If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                        Dim newVal As Int32 = Nothing
-                        If objResults.GetType().ToString = "System.String" Then
-                            ' String results go through Decimal and Math.Round, which rounds
-                            ' halves to the even neighbour: "2.5" stores 2 and "3.5" stores 4.
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Int32" Then
-                            newVal = CType(objResults, Int32)
-                        Else
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
-                        End If
+                        ' Results go through Decimal and Math.Round, which rounds
+                        ' halves to the even neighbour: "2.5" stores 2 and "3.5" stores 4.
+                        Dim newVal As Int32 = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         ' A null stored value converts to 0, so a result of 0 over an empty field
                         ' is not written.
                         If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentContact)) <> newVal Then
@@ -1834,14 +1819,7 @@ Public Class Math
             Case FieldDataType.Integer2
                 Try
                     If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                        Dim newVal As Int32 = Nothing
-                        If objResults.GetType().ToString = "System.String" Then
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Int32" Then
-                            newVal = CType(objResults, Int32)
-                        Else
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
-                        End If
+                        Dim newVal As Int32 = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentCompany)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentCompany, newVal)
                         End If
@@ -2008,14 +1986,7 @@ Public Class Math
             Case FieldDataType.Integer2
                 Try
                     If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                        Dim newVal As Int32 = Nothing
-                        If objResults.GetType().ToString = "System.String" Then
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Int32" Then
-                            newVal = CType(objResults, Int32)
-                        Else
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
-                        End If
+                        Dim newVal As Int32 = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentGroup)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentGroup, newVal)
                         End If
@@ -2201,14 +2172,7 @@ Public Class Math
             Case FieldDataType.Integer2
                 Try
                     If isTxtExpressionGood = True And Not objResults Is Nothing Then
-                        Dim newVal As Int32 = Nothing
-                        If objResults.GetType().ToString = "System.String" Then
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                        ElseIf objResults.GetType().ToString = "System.Int32" Then
-                            newVal = CType(objResults, Int32)
-                        Else
-                            newVal = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
-                        End If
+                        Dim newVal As Int32 = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                         If Convert.ToInt32(ResultsFieldDescriptor.GetValue(CurrentOpportunity)) <> newVal Then
                             ResultsFieldDescriptor.SetValue(CurrentOpportunity, newVal)
                         End If
