@@ -276,57 +276,53 @@ Partial Public Class frmMathFunctionEdit
   ''' Merges the current record's data into the script pane text. Any exception is passed to the caller.
   ''' </summary>
   Private Function GetScriptMerged() As String
-    Try
-      Dim customEntityItem As CustomSubEntityGallanex = Nothing
-      Dim customEntityItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+    Dim customEntityItem As CustomSubEntityGallanex = Nothing
+    Dim customEntityItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
 
-      Dim ProductItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct) = Nothing
-      Dim ProductItem As Act.Framework.Opportunities.OpportunityProduct = Nothing
-      ' These are separate Ifs, not ElseIf, so if the form matches more than one type the last
-      ' matching assignment wins.
-      If Not Me.DataEntryForm Is Nothing Then
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanex Then
-          customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityItem()
-          customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityManager()
-        End If
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities Then
-          customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityItem()
-          customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityManager()
-        End If
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts Then
-          ProductItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts).GetEntityItem()
-          ProductItemManager = HostFramework.Products.OpportunityProductManager
-        End If
-      Else
-        ' With no data-entry form the manager is looked up from the entity name, and item and
-        ' product stay Nothing.
-        customEntityItemManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, Me.Entityname)
+    Dim ProductItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct) = Nothing
+    Dim ProductItem As Act.Framework.Opportunities.OpportunityProduct = Nothing
+    ' These are separate Ifs, not ElseIf, so if the form matches more than one type the last
+    ' matching assignment wins.
+    If Not Me.DataEntryForm Is Nothing Then
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanex Then
+        customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityItem()
+        customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityManager()
       End If
-      Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
-      Dim sTempWhere As String
-      Select Case Entityname.ToUpper()
-        Case "CONTACT"
-          ent = ACTData.ACTTableName.TBL_CONTACT
-        Case "COMPANY"
-          ent = ACTData.ACTTableName.TBL_COMPANY
-        Case "GROUP"
-          ent = ACTData.ACTTableName.TBL_GROUP
-        Case "OPPORTUNITY"
-          ent = ACTData.ACTTableName.TBL_OPPORTUNITY
-        Case "TOOLKITEXTENDED_ACTV"
-          ent = ACTData.ACTTableName.Current 'custom
-        Case Else
-          ent = ACTData.ACTTableName.Current 'custom
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities Then
+        customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityItem()
+        customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityManager()
+      End If
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts Then
+        ProductItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts).GetEntityItem()
+        ProductItemManager = HostFramework.Products.OpportunityProductManager
+      End If
+    Else
+      ' With no data-entry form the manager is looked up from the entity name, and item and
+      ' product stay Nothing.
+      customEntityItemManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, Me.Entityname)
+    End If
+    Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
+    Dim sTempWhere As String
+    Select Case Entityname.ToUpper()
+      Case "CONTACT"
+        ent = ACTData.ACTTableName.TBL_CONTACT
+      Case "COMPANY"
+        ent = ACTData.ACTTableName.TBL_COMPANY
+      Case "GROUP"
+        ent = ACTData.ACTTableName.TBL_GROUP
+      Case "OPPORTUNITY"
+        ent = ACTData.ACTTableName.TBL_OPPORTUNITY
+      Case "TOOLKITEXTENDED_ACTV"
+        ent = ACTData.ACTTableName.Current 'custom
+      Case Else
+        ent = ACTData.ACTTableName.Current 'custom
 
-      End Select
+    End Select
 
-      sTempWhere = CStr(Gallanex.Common.Classes.Math.GetExpression(Me.HostApplication, Me.HostFramework, RichEditScript.Text, customEntityItem, customEntityItemManager, ProductItemManager, Me.HostApplication.ApplicationState.CurrentContact, Me.HostApplication.ApplicationState.CurrentCompany, Me.HostApplication.ApplicationState.CurrentGroup, Me.HostApplication.ApplicationState.CurrentOpportunity, ProductItem, ent, Me.DataEntryForm))
+    sTempWhere = CStr(Gallanex.Common.Classes.Math.GetExpression(Me.HostApplication, Me.HostFramework, RichEditScript.Text, customEntityItem, customEntityItemManager, ProductItemManager, Me.HostApplication.ApplicationState.CurrentContact, Me.HostApplication.ApplicationState.CurrentCompany, Me.HostApplication.ApplicationState.CurrentGroup, Me.HostApplication.ApplicationState.CurrentOpportunity, ProductItem, ent, Me.DataEntryForm))
 
 
-      Return sTempWhere
-    Catch ex As Exception
-      Throw
-    End Try
+    Return sTempWhere
   End Function
 
   ''' <summary>
@@ -334,54 +330,50 @@ Partial Public Class frmMathFunctionEdit
   ''' changes.
   ''' </summary>
   Private Function GetFunctionMerged() As String
-    Try
-      Dim customEntityItem As CustomSubEntityGallanex = Nothing
-      Dim customEntityItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+    Dim customEntityItem As CustomSubEntityGallanex = Nothing
+    Dim customEntityItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
 
-      Dim ProductItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct) = Nothing
-      Dim ProductItem As Act.Framework.Opportunities.OpportunityProduct = Nothing
+    Dim ProductItemManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Act.Framework.Opportunities.OpportunityProduct) = Nothing
+    Dim ProductItem As Act.Framework.Opportunities.OpportunityProduct = Nothing
 
-      If Not Me.DataEntryForm Is Nothing Then
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanex Then
-          customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityItem()
-          customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityManager()
-        End If
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities Then
-          customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityItem()
-          customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityManager()
-        End If
-        If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts Then
-          ProductItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts).GetEntityItem()
-          ProductItemManager = HostFramework.Products.OpportunityProductManager
-        End If
-      Else
-        customEntityItemManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, Me.Entityname)
+    If Not Me.DataEntryForm Is Nothing Then
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanex Then
+        customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityItem()
+        customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanex).GetEntityManager()
       End If
-      Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
-      Dim sTempWhere As String
-      Select Case Entityname.ToUpper()
-        Case "CONTACT"
-          ent = ACTData.ACTTableName.TBL_CONTACT
-        Case "COMPANY"
-          ent = ACTData.ACTTableName.TBL_COMPANY
-        Case "GROUP"
-          ent = ACTData.ACTTableName.TBL_GROUP
-        Case "OPPORTUNITY"
-          ent = ACTData.ACTTableName.TBL_OPPORTUNITY
-        Case "TOOLKITEXTENDED_ACTV"
-          ent = ACTData.ACTTableName.Current 'custom
-        Case Else
-          ent = ACTData.ACTTableName.Current 'custom
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities Then
+        customEntityItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityItem()
+        customEntityItemManager = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexActivities).GetEntityManager()
+      End If
+      If TypeOf Me.DataEntryForm Is Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts Then
+        ProductItem = CType(Me.DataEntryForm, Gallanex.Common.Classes.frmSubEntityItemEditGallanexProducts).GetEntityItem()
+        ProductItemManager = HostFramework.Products.OpportunityProductManager
+      End If
+    Else
+      customEntityItemManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, Me.Entityname)
+    End If
+    Dim ent As ACTData.ACTTableName = ACTData.ACTTableName.Current
+    Dim sTempWhere As String
+    Select Case Entityname.ToUpper()
+      Case "CONTACT"
+        ent = ACTData.ACTTableName.TBL_CONTACT
+      Case "COMPANY"
+        ent = ACTData.ACTTableName.TBL_COMPANY
+      Case "GROUP"
+        ent = ACTData.ACTTableName.TBL_GROUP
+      Case "OPPORTUNITY"
+        ent = ACTData.ACTTableName.TBL_OPPORTUNITY
+      Case "TOOLKITEXTENDED_ACTV"
+        ent = ACTData.ACTTableName.Current 'custom
+      Case Else
+        ent = ACTData.ACTTableName.Current 'custom
 
-      End Select
+    End Select
 
-      sTempWhere = CStr(Gallanex.Common.Classes.Math.GetExpression(Me.HostApplication, Me.HostFramework, RichEditFunctions.Text, customEntityItem, customEntityItemManager, ProductItemManager, Me.HostApplication.ApplicationState.CurrentContact, Me.HostApplication.ApplicationState.CurrentCompany, Me.HostApplication.ApplicationState.CurrentGroup, Me.HostApplication.ApplicationState.CurrentOpportunity, ProductItem, ent, Me.DataEntryForm))
+    sTempWhere = CStr(Gallanex.Common.Classes.Math.GetExpression(Me.HostApplication, Me.HostFramework, RichEditFunctions.Text, customEntityItem, customEntityItemManager, ProductItemManager, Me.HostApplication.ApplicationState.CurrentContact, Me.HostApplication.ApplicationState.CurrentCompany, Me.HostApplication.ApplicationState.CurrentGroup, Me.HostApplication.ApplicationState.CurrentOpportunity, ProductItem, ent, Me.DataEntryForm))
 
 
-      Return sTempWhere
-    Catch ex As Exception
-      Throw
-    End Try
+    Return sTempWhere
   End Function
 
   Private Sub RunTest()
