@@ -422,9 +422,7 @@ Public Class frmMathWizard
         cboContactFieldsAnother.Enabled = RadioButton2.Checked
         pnlFormula.Enabled = RadioButton3.Checked
 
-        If RadioButton1.Checked Then
-            FormulaType = 1
-        ElseIf RadioButton2.Checked Then
+        If RadioButton1.Checked OrElse RadioButton2.Checked Then
             FormulaType = 1
         ElseIf RadioButton3.Checked Then
             FormulaType = 3
