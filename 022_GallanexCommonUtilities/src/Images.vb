@@ -131,13 +131,11 @@ Public Class Images
             ' With no parent, the bounds are already in screen coordinates.
             If ctl.Parent IsNot Nothing Then
                rectangle = ctl.Parent.RectangleToScreen(rectangle)
-               ' The control's bounds go from parent coordinates to screen coordinates and then
-               ' to its own client coordinates. Where the control has a border, this gives
-               ' negative X and Y.
-               rectangle2 = ctl.RectangleToClient(rectangle)
-            Else
-               rectangle2 = ctl.RectangleToClient(rectangle)
             End If
+            ' The control's bounds go from parent coordinates to screen coordinates and then
+            ' to its own client coordinates. Where the control has a border, this gives
+            ' negative X and Y.
+            rectangle2 = ctl.RectangleToClient(rectangle)
          End If
          Dim bitmap As Bitmap
          If under Then
