@@ -9,9 +9,14 @@ Imports Xunit
 ''' </summary>
 Public Class DocEngineTests
 
-    Friend Shared Function LogOn() As Act.UI.ActApplication
+    Friend Shared Function LogOn(Optional ByVal Edit As Action(Of XElement) = Nothing) As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(DocEngineTests).Assembly.Location), "sample.xml"), File)
+        If Edit IsNot Nothing Then
+            Dim Data As XElement = XElement.Load(File)
+            Edit(Data)
+            Data.Save(File)
+        End If
         Dim App As New Act.UI.ActApplication
         App.Logon(File, "Alex Reed", "")
         Return App

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Toolkit
 Imports Xunit
@@ -11,14 +10,10 @@ Public Class ToolkitMathMendsTests
 
     ''' <summary>The sample database with a Number field "Visits" on the contacts, the user's own record holding 40000.</summary>
     Friend Shared Function Logon() As Act.UI.ActApplication
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        Dim Xml As String = IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(ToolkitMathMendsTests).Assembly.Location), "sample.xml"))
-        Xml = Xml.Replace("<FullName>Alex Reed</FullName>", "<FullName>Alex Reed</FullName><VISITS>40000</VISITS>")
-        Xml = Xml.Replace("</ActDatabase>", "  <Field><ID>" & Guid.NewGuid().ToString() & "</ID><Table>Contact</Table><Column>VISITS</Column><DisplayName>Visits</DisplayName><DataType>Number</DataType></Field>" & vbLf & "</ActDatabase>")
-        IO.File.WriteAllText(File, Xml)
-        Dim App As New Act.UI.ActApplication
-        App.Logon(File, "Alex Reed", "")
-        Return App
+        Return DocEngineTests.LogOn(Sub(Data As XElement)
+                                        Data.Descendants("FullName").Single(Function(F) F.Value = "Alex Reed").AddAfterSelf(New XElement("VISITS", "40000"))
+                                        Data.Add(XElement.Parse("<Field><ID>" & Guid.NewGuid().ToString() & "</ID><Table>Contact</Table><Column>VISITS</Column><DisplayName>Visits</DisplayName><DataType>Number</DataType></Field>"))
+                                    End Sub)
     End Function
 
     Private Shared Function Functions(ByVal Formula As String) As DataSet
