@@ -43,8 +43,8 @@ Partial Public Class UsrViewCalendar
     Private Sub Timeline_TimeLineDroppingItem(sender As Object, e As Janus.Windows.TimeLine.DroppingItemEventArgs) Handles Timeline.TimeLineDroppingItem
 
         Try
-            ' Host handlers stay detached while the activity is changed and saved below. Every
-            ' Exit Try path re-adds them before leaving.
+            ' Host handlers stay detached while the activity is changed and saved below. The
+            ' Finally re-adds them on every path, Exit Try and errors included.
             RemoveHostAppplicationHandlers()
             If TypeOf (e.Item.Tag) Is Contact Then
             ElseIf TypeOf (e.Item.Tag) Is CustomSubEntityGallanex Then
@@ -59,7 +59,6 @@ Partial Public Class UsrViewCalendar
                         ' The drop is undone and the user is told to edit the recurring activity
                         ' by double-click instead.
                         e.Cancel = True
-                        AddHostAppplicationHandlers()
                         Exit Try
                     End If
 
@@ -71,7 +70,6 @@ Partial Public Class UsrViewCalendar
                 If activity IsNot Nothing AndAlso activity.IsCleared Then
                     If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, activity) <> DialogResult.Yes Then
                         e.Cancel = True
-                        AddHostAppplicationHandlers()
                         Exit Try
                     End If
                 End If
@@ -179,11 +177,11 @@ Partial Public Class UsrViewCalendar
                     End Select
                 End If
             End If
-            AddHostAppplicationHandlers()
         Catch ex As Exception
             e.Cancel = True
-            AddHostAppplicationHandlers()
             LogError.Write(ex, "Schedule1_DroppingAppointment")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
 
     End Sub

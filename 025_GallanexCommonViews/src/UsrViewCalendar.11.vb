@@ -43,8 +43,8 @@ Partial Public Class UsrViewCalendar
 
  Private Sub Timeline_TimeLineDroppingItem(ByVal sender As System.Object, ByVal e As Janus.Windows.TimeLine.DroppingItemEventArgs) Handles Timeline.TimeLineDroppingItem
   Try
-   ' Host handlers stay detached while the drop is processed. Each early Exit Sub below
-   ' re-attaches them first, so keep that pairing when adding new returns.
+   ' Host handlers stay detached while the drop is processed. The Finally re-attaches them on
+   ' every path, early Exit Sub and errors included.
    RemoveHostAppplicationHandlers()
 
    ' Contact dates, Google events and custom records fall through without any write.
@@ -66,7 +66,6 @@ Partial Public Class UsrViewCalendar
       If Not DirectCast(e.Item.Tag, Activity).RecurPeriod = Act.Framework.Activities.ActivityRecurPeriod.None Then
        MessageBox.Show("Dragging of a single instance of a recurring activity is not allowed." & vbCr & vbCr & "You need to double-click to open, then change the activity.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.Information)
        e.Cancel = True
-       AddHostAppplicationHandlers()
        Exit Sub
       End If
      End If
@@ -79,7 +78,6 @@ Partial Public Class UsrViewCalendar
      Dim xResultClear As DialogResult = Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, cActivity)
      If Not xResultClear = Windows.Forms.DialogResult.Yes Then
       e.Cancel = True
-      AddHostAppplicationHandlers()
       Exit Sub
      End If
     End If
@@ -197,12 +195,11 @@ Partial Public Class UsrViewCalendar
 
    End If
 
-   AddHostAppplicationHandlers()
-
   Catch ex As Exception
    e.Cancel = True
-   AddHostAppplicationHandlers()
    Call LogError.Write(ex, "Schedule1_DroppingAppointment")
+  Finally
+   AddHostAppplicationHandlers()
   End Try
  End Sub
 
