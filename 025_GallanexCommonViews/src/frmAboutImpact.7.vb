@@ -448,23 +448,7 @@ Partial Public Class frmAboutImpact
     Private Sub GridEXActivityTypesEdit_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEXActivityTypesEdit.CellValueChanged
         Try
             If e.Column.ActAsSelector Then
-                Dim Disabled As Boolean = False
-                Disabled = Me.GridEXActivityTypesEdit.GetRow.IsChecked
-
-                Dim ActivityTypeKey As String = Me.GridEXActivityTypesEdit.GetRow.DataRow.Key
-                ' Keep the bound object's Enabled in step with the check box, because
-                ' LoadingRow restores IsChecked from it.
-                CType(Me.GridEXActivityTypesEdit.GetRow.DataRow, myGridEXFormatCondition).Enabled = Disabled
-
-                For Each Drow As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
-                    ' AndAlso skips the comparison on DBNull, because comparing DBNull with a
-                    ' String would throw. Every Rules row whose Column2 matches the key is
-                    ' updated, not only the first.
-                    If Drow("Column2") IsNot DBNull.Value AndAlso Drow("Column2") = ActivityTypeKey Then
-                        Drow("isEnabled") = Disabled
-                    End If
-                Next
-
+                SetActivityTypeEditEnabled(Me.GridEXActivityTypesEdit.GetRow.IsChecked)
             End If
 
         Catch ex As Exception
@@ -476,29 +460,33 @@ Partial Public Class frmAboutImpact
         Try
             'Switch Disabled setting
             Me.GridEXActivityTypesEdit.GetRow.IsChecked = Not Me.GridEXActivityTypesEdit.GetRow.IsChecked
-            ' Copy the new check state into the bound object, because LoadingRow sets
-            ' IsChecked from Enabled each time the row is loaded. Without this, a redraw would
-            ' undo the toggle.
-            CType(Me.GridEXActivityTypesEdit.GetRow.DataRow, myGridEXFormatCondition).Enabled = Me.GridEXActivityTypesEdit.GetRow.IsChecked
-
-            'mirror value in table used to define code to enable disable strings
-            Dim Disabled As Boolean = False
-            Disabled = Me.GridEXActivityTypesEdit.GetRow.IsChecked
-
-            Dim ActivityTypeKey As String = Me.GridEXActivityTypesEdit.GetRow.DataRow.Key
-
-            For Each Drow As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
-                ' AndAlso skips the comparison on DBNull, because comparing DBNull with a
-                ' String would throw. Every Rules row whose Column2 matches the key is
-                ' updated, not only the first.
-                If Drow("Column2") IsNot DBNull.Value AndAlso Drow("Column2") = ActivityTypeKey Then
-                    Drow("isEnabled") = Disabled
-                End If
-            Next
+            SetActivityTypeEditEnabled(Me.GridEXActivityTypesEdit.GetRow.IsChecked)
 
         Catch ex As Exception
             LogError.Write(ex, "GridEXActivityTypesEdit_DoubleClick")
         End Try
+    End Sub
+    ''' <summary>
+    ''' Writes the current row's check state into the bound object and into the matching Rules
+    ''' rows. Callers handle errors, e.g. when there is no current row.
+    ''' </summary>
+    Private Sub SetActivityTypeEditEnabled(ByVal Value As Boolean)
+        ' Keep the bound object's Enabled in step with the check box, because LoadingRow
+        ' restores IsChecked from it each time the row is loaded. Without this, a redraw would
+        ' undo the change.
+        CType(Me.GridEXActivityTypesEdit.GetRow.DataRow, myGridEXFormatCondition).Enabled = Value
+
+        'mirror value in table used to define code to enable disable strings
+        Dim ActivityTypeKey As String = Me.GridEXActivityTypesEdit.GetRow.DataRow.Key
+
+        For Each Drow As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
+            ' AndAlso skips the comparison on DBNull, because comparing DBNull with a
+            ' String would throw. Every Rules row whose Column2 matches the key is
+            ' updated, not only the first.
+            If Drow("Column2") IsNot DBNull.Value AndAlso Drow("Column2") = ActivityTypeKey Then
+                Drow("isEnabled") = Value
+            End If
+        Next
     End Sub
     Private Sub GridEXActivityTypesProjects_DoubleClick(sender As System.Object, e As System.EventArgs) Handles GridEXActivityTypesProjects.DoubleClick
         Try

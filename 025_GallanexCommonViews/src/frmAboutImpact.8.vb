@@ -55,10 +55,7 @@ Partial Public Class frmAboutImpact
             ' is only logged. The check set in code raises no CellValueChanged, so Enabled and
             ' isEnabled are written here as the DoubleClick handler writes them.
             GridEXActivityTypesEdit.GetRow.IsChecked = True
-            CType(Me.GridEXActivityTypesEdit.GetRow.DataRow, myGridEXFormatCondition).Enabled = True
-            For Each Drow As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
-                If Drow("Column2") IsNot DBNull.Value AndAlso Drow("Column2") = Me.GridEXActivityTypesEdit.GetRow.DataRow.Key Then Drow("isEnabled") = True
-            Next
+            SetActivityTypeEditEnabled(True)
         Catch ex As Exception
             LogError.Write(ex, "uiBtnActivityUseEnhanced_Click")
         End Try
