@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Windows.Forms
 Imports Gallanex.Common.Views
 Imports Gallanex.Common.Utilities
@@ -11,11 +10,7 @@ Imports Xunit
 Public Class CalendarMendsTests
 
     Private Shared Sub WithCalendar(ByVal Mode As UsrViewCalendar.ScheduleMode, ByVal Body As Action(Of UsrViewCalendar, Janus.Windows.Schedule.Schedule))
-        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(CalendarMendsTests).Assembly.Location), "sample.xml"), File)
-        Dim App As New Act.UI.ActApplication
-        App.Show()
-        App.Logon(File, "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         Try
             Using form As New Form
                 Dim Calendar As New UsrViewCalendar(App, App.ActFramework, GallanexEnumorators.EntityViewMode.Calendar, GallanexEnumorators.EntityTabMode.None, Mode)

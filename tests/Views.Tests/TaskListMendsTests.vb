@@ -60,11 +60,7 @@ Public Class TaskListMendsTests
     ''' </summary>
     <Fact>
     Public Sub ASeriesItemTwoWeeksAfterTheAnchorStartsFourteenDaysAfterIt()
-        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TaskListMendsTests).Assembly.Location), "sample.xml"), Data)
-        Dim App As New Act.UI.ActApplication
-        App.Show()
-        App.Logon(Data, "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()
         ' The user answers OK to the count of activities created.
         Dim Answers As New Timer With {.Interval = 150}
         AddHandler Answers.Tick, Sub()
