@@ -162,36 +162,36 @@ Partial Public Class usrViewGeneric
                                             oDSEntitySubItems = GetCustomDataSetUnified(pSQLWhereTabContex & IIf(pSQLWhereTabContex.Length = 0, "", " and ") & ParentFKField)
 
                                             Using frmProgress As New frmProgressBar
-                                            frmProgress.Text = "Filtering on attached contacts"
-                                            Dim CanShowProgressFiltering = False
-                                            If oDSEntitySubItems.Tables(0).Rows.Count > 100 Then
-                                                frmProgress.ProgressBar1.Maximum = oDSEntitySubItems.Tables(0).Rows.Count
-                                                frmProgress.Visible = True
-                                                frmProgress.TopMost = True
-                                                frmProgress.Show()
-                                                frmProgress.Refresh()
-                                                CanShowProgressFiltering = True
-                                            End If
-                                            Dim RowCounter As Integer = 0
-                                            For Each Row As DataRow In oDSEntitySubItems.Tables(0).Rows
-                                                RowCounter += 1
-                                                Dim coll = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, "BILLINGEVENTS", Nothing, CType(Row("BILLINGEVENTS BILLINGEVENTSID"), System.Guid))
-                                                Dim attachedContacts As ContactList = CType(coll(0), Act.Framework.CustomEntities.CustomSubEntity).GetContacts(Nothing)
-                                                For Each attachedContact As Contact In attachedContacts
-                                                    Row("CONTACT CONTACT") += ", " & attachedContact.FullName
-                                                Next
-                                                If Not Row("CONTACT CONTACT").ToString.IndexOf(CriteriaStartsWiht, 0, StringComparison.OrdinalIgnoreCase) >= 0 Then
-                                                    Row.Delete()
+                                                frmProgress.Text = "Filtering on attached contacts"
+                                                Dim CanShowProgressFiltering = False
+                                                If oDSEntitySubItems.Tables(0).Rows.Count > 100 Then
+                                                    frmProgress.ProgressBar1.Maximum = oDSEntitySubItems.Tables(0).Rows.Count
+                                                    frmProgress.Visible = True
+                                                    frmProgress.TopMost = True
+                                                    frmProgress.Show()
+                                                    frmProgress.Refresh()
+                                                    CanShowProgressFiltering = True
                                                 End If
-                                                If CanShowProgressFiltering = True Then
-                                                    If RowCounter Mod 20 = 0 Then
-                                                        frmProgress.ProgressBar1.Value = Math.Min(RowCounter, frmProgress.ProgressBar1.Maximum) ' to refresh the progress bar
-                                                        System.Windows.Forms.Application.DoEvents()
+                                                Dim RowCounter As Integer = 0
+                                                For Each Row As DataRow In oDSEntitySubItems.Tables(0).Rows
+                                                    RowCounter += 1
+                                                    Dim coll = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityListByGuids(HostFramework, "BILLINGEVENTS", Nothing, CType(Row("BILLINGEVENTS BILLINGEVENTSID"), System.Guid))
+                                                    Dim attachedContacts As ContactList = CType(coll(0), Act.Framework.CustomEntities.CustomSubEntity).GetContacts(Nothing)
+                                                    For Each attachedContact As Contact In attachedContacts
+                                                        Row("CONTACT CONTACT") += ", " & attachedContact.FullName
+                                                    Next
+                                                    If Not Row("CONTACT CONTACT").ToString.IndexOf(CriteriaStartsWiht, 0, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                                                        Row.Delete()
                                                     End If
-                                                End If
-                                                If frmProgress.CancelRequested Then Exit For
-                                            Next
-                                            frmProgress.Hide()
+                                                    If CanShowProgressFiltering = True Then
+                                                        If RowCounter Mod 20 = 0 Then
+                                                            frmProgress.ProgressBar1.Value = Math.Min(RowCounter, frmProgress.ProgressBar1.Maximum) ' to refresh the progress bar
+                                                            System.Windows.Forms.Application.DoEvents()
+                                                        End If
+                                                    End If
+                                                    If frmProgress.CancelRequested Then Exit For
+                                                Next
+                                                frmProgress.Hide()
                                             End Using
                                         End If
                                     End If

@@ -408,25 +408,25 @@ Partial Public Class usrViewGeneric
                     ' before the filter cells are read. The user's current row is put back afterwards.
                     Dim savedRow As Integer = usrGridExGeneric.GridEX.Row
                     Try
-                    usrGridExGeneric.GridEX.Row = -2
-                    For Each gridcell As GridEXCell In usrGridExGeneric.GridEX.FilterRow.Cells
-                        If gridcell.Column.Visible Then
-                            ' Columns whose DataMember starts with the upper-cased display name
-                            ' followed by a space are skipped. Any other visible column with a
-                            ' non-empty filter value turns virtual mode off. A DBNull value counts
-                            ' as empty.
-                            If gridcell.Column.DataMember.StartsWith(EntityDisplayName.ToUpper & " ") Then
-                            Else
-                                Dim FilterCriteria As Object
-                                FilterCriteria = usrGridExGeneric.GridEX.GetValue(gridcell.Column)
-                                If FilterCriteria Is System.DBNull.Value Then FilterCriteria = String.Empty
-                                If Not String.IsNullOrEmpty(CType(FilterCriteria, String)) Then
-                                    _VirtualMode = False
-                                    Return False
+                        usrGridExGeneric.GridEX.Row = -2
+                        For Each gridcell As GridEXCell In usrGridExGeneric.GridEX.FilterRow.Cells
+                            If gridcell.Column.Visible Then
+                                ' Columns whose DataMember starts with the upper-cased display name
+                                ' followed by a space are skipped. Any other visible column with a
+                                ' non-empty filter value turns virtual mode off. A DBNull value counts
+                                ' as empty.
+                                If gridcell.Column.DataMember.StartsWith(EntityDisplayName.ToUpper & " ") Then
+                                Else
+                                    Dim FilterCriteria As Object
+                                    FilterCriteria = usrGridExGeneric.GridEX.GetValue(gridcell.Column)
+                                    If FilterCriteria Is System.DBNull.Value Then FilterCriteria = String.Empty
+                                    If Not String.IsNullOrEmpty(CType(FilterCriteria, String)) Then
+                                        _VirtualMode = False
+                                        Return False
+                                    End If
                                 End If
                             End If
-                        End If
-                    Next
+                        Next
                     Finally
                         usrGridExGeneric.GridEX.Row = savedRow
                     End Try

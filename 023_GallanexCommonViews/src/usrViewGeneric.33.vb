@@ -200,32 +200,32 @@ Partial Public Class usrViewGeneric
         Dim randomLookup As New Dictionary(Of String, String)
         Dim deleteList As New ArrayList
         Try
-        ' /// Take the first occurance of the entity record and flag the duplicate as 
-        ' /// ready for delete from the DataSet
-        For Each dRow As DataRow In ds.Tables(0).Rows
-          If IncomingCriteriaHasEntityName = True Then
-            frmProgress.ProgressBar1.PerformStep()
-            Application.DoEvents()
-          End If
-          ' ToString turns DBNull into "", so all rows with a null id after the first are treated
-          ' as duplicates and dropped.
-          Dim entityId As String = dRow.Item(sFieldMain).ToString
-          If randomLookup.ContainsKey(entityId) Then
-            deleteList.Add(dRow)
-          Else
-            randomLookup.Add(entityId, entityId)
-          End If
-        Next
+          ' /// Take the first occurance of the entity record and flag the duplicate as 
+          ' /// ready for delete from the DataSet
+          For Each dRow As DataRow In ds.Tables(0).Rows
+            If IncomingCriteriaHasEntityName = True Then
+              frmProgress.ProgressBar1.PerformStep()
+              Application.DoEvents()
+            End If
+            ' ToString turns DBNull into "", so all rows with a null id after the first are treated
+            ' as duplicates and dropped.
+            Dim entityId As String = dRow.Item(sFieldMain).ToString
+            If randomLookup.ContainsKey(entityId) Then
+              deleteList.Add(dRow)
+            Else
+              randomLookup.Add(entityId, entityId)
+            End If
+          Next
 
-        ' /// Remove rows flagged for delete
-        For Each rowToDelete As DataRow In deleteList
-          ds.Tables(0).Rows.Remove(rowToDelete)
-        Next
+          ' /// Remove rows flagged for delete
+          For Each rowToDelete As DataRow In deleteList
+            ds.Tables(0).Rows.Remove(rowToDelete)
+          Next
 
         Finally
-        If IncomingCriteriaHasEntityName = True Then
-          frmProgress.Close()
-        End If
+          If IncomingCriteriaHasEntityName = True Then
+            frmProgress.Close()
+          End If
         End Try
 
         If ds.Tables.Count > 0 Then

@@ -246,15 +246,15 @@ Partial Public Class usrViewGeneric
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
                                             Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                            frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-                                            Dim res As DialogResult = frmselect.ShowDialog()
-                                            ' Cancelling the selection dialog ends the method, and
-                                            ' no item is created.
-                                            If res = Windows.Forms.DialogResult.OK Then
-                                                oCompanyList = frmselect.SelectedCompanies
-                                            Else
-                                                Exit Sub
-                                            End If
+                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                                                Dim res As DialogResult = frmselect.ShowDialog()
+                                                ' Cancelling the selection dialog ends the method, and
+                                                ' no item is created.
+                                                If res = Windows.Forms.DialogResult.OK Then
+                                                    oCompanyList = frmselect.SelectedCompanies
+                                                Else
+                                                    Exit Sub
+                                                End If
                                             End Using
                                         End If
                                     Case "Act.UI.IGroupDetailView"
@@ -262,13 +262,13 @@ Partial Public Class usrViewGeneric
                                             oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                         Else
                                             Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                            frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
-                                            Dim res As DialogResult = frmselect.ShowDialog()
-                                            If res = Windows.Forms.DialogResult.OK Then
-                                                oGroupList = frmselect.SelectedGroups
-                                            Else
-                                                Exit Sub
-                                            End If
+                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
+                                                Dim res As DialogResult = frmselect.ShowDialog()
+                                                If res = Windows.Forms.DialogResult.OK Then
+                                                    oGroupList = frmselect.SelectedGroups
+                                                Else
+                                                    Exit Sub
+                                                End If
                                             End Using
                                         End If
 
@@ -310,13 +310,13 @@ Partial Public Class usrViewGeneric
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
                                             Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                            frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-                                            Dim res As DialogResult = frmselect.ShowDialog()
-                                            If res = Windows.Forms.DialogResult.OK Then
-                                                oCompanyList = frmselect.SelectedCompanies
-                                            Else
-                                                Exit Sub
-                                            End If
+                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                                                Dim res As DialogResult = frmselect.ShowDialog()
+                                                If res = Windows.Forms.DialogResult.OK Then
+                                                    oCompanyList = frmselect.SelectedCompanies
+                                                Else
+                                                    Exit Sub
+                                                End If
                                             End Using
                                         End If
                                     Case GallanexEnumorators.EntityTabMode.Group
@@ -324,13 +324,13 @@ Partial Public Class usrViewGeneric
                                             oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                         Else
                                             Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                            frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
-                                            Dim res As DialogResult = frmselect.ShowDialog()
-                                            If res = Windows.Forms.DialogResult.OK Then
-                                                oGroupList = frmselect.SelectedGroups
-                                            Else
-                                                Exit Sub
-                                            End If
+                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
+                                                Dim res As DialogResult = frmselect.ShowDialog()
+                                                If res = Windows.Forms.DialogResult.OK Then
+                                                    oGroupList = frmselect.SelectedGroups
+                                                Else
+                                                    Exit Sub
+                                                End If
                                             End Using
                                         End If
 
@@ -376,15 +376,15 @@ Partial Public Class usrViewGeneric
                                             oCompanyList = HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany)
                                         Else
                                             Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                            frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-                                            Dim res As DialogResult = frmselect.ShowDialog()
-                                            ' Unlike the Standard and Custom modes, cancelling
-                                            ' here does not end the method. With flags Company Or
-                                            ' Group, no current company and a cancelled dialog,
-                                            ' the group step runs next.
-                                            If res = Windows.Forms.DialogResult.OK Then
-                                                oCompanyList = frmselect.SelectedCompanies
-                                            End If
+                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                                                Dim res As DialogResult = frmselect.ShowDialog()
+                                                ' Unlike the Standard and Custom modes, cancelling
+                                                ' here does not end the method. With flags Company Or
+                                                ' Group, no current company and a cancelled dialog,
+                                                ' the group step runs next.
+                                                If res = Windows.Forms.DialogResult.OK Then
+                                                    oCompanyList = frmselect.SelectedCompanies
+                                                End If
                                             End Using
                                         End If
                                     End If
@@ -394,11 +394,11 @@ Partial Public Class usrViewGeneric
                                                 oGroupList = HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup)
                                             Else
                                                 Using frmselect As New frmSelectGroupCompany(HostFramework, EntityName)
-                                                frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
-                                                Dim res As DialogResult = frmselect.ShowDialog()
-                                                If res = Windows.Forms.DialogResult.OK Then
-                                                    oGroupList = frmselect.SelectedGroups
-                                                End If
+                                                    frmselect.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
+                                                    Dim res As DialogResult = frmselect.ShowDialog()
+                                                    If res = Windows.Forms.DialogResult.OK Then
+                                                        oGroupList = frmselect.SelectedGroups
+                                                    End If
                                                 End Using
                                             End If
                                         End If

@@ -195,8 +195,7 @@ Partial Public Class usrViewGeneric
 
                 Me.AddHostAppplicationHandlers()
 
-                If oProgressBar.Visible Then oProgressBar.Visible = False
-                oProgressBar.Dispose()
+                oProgressBar.Close()
                 RefreshList()
             End If
         Catch ex As System.Exception
@@ -218,28 +217,28 @@ Partial Public Class usrViewGeneric
                 Me.RemoveHostAppplicationHandlers()
                 Try
 
-                AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
+                    AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
 
-                ' With a single selection, the command toggles: a cleared activity is
-                ' uncleared, and any other activity is cleared. The list is refreshed only
-                ' when the dialog returns OK.
-                If oActivity.IsCleared Then
-                    If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, oActivity) = DialogResult.OK Then
-                        RefreshList()
-                    End If
-                Else
-                    mStyle = GetEditStyle(odsTypesEditForms, oActivity.TypeName)
-                    ' In the all-activities and my-activities grids, the Normal style is used
-                    ' whatever the type mapping says.
-                    If EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.EnumActivityAllGrid Or _
-                        EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.EnumActivityMyGrid Then
-                        mStyle = EditStyle.Normal
-                    End If
-                    If Gallanex.Common.Classes.Activities.ClearActivity(HostApplication, HostFramework, oActivity, Nothing, mStyle) = DialogResult.OK Then
-                        RefreshList()
+                    ' With a single selection, the command toggles: a cleared activity is
+                    ' uncleared, and any other activity is cleared. The list is refreshed only
+                    ' when the dialog returns OK.
+                    If oActivity.IsCleared Then
+                        If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, oActivity) = DialogResult.OK Then
+                            RefreshList()
+                        End If
+                    Else
+                        mStyle = GetEditStyle(odsTypesEditForms, oActivity.TypeName)
+                        ' In the all-activities and my-activities grids, the Normal style is used
+                        ' whatever the type mapping says.
+                        If EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.EnumActivityAllGrid Or _
+                            EntityViewMode = Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.EnumActivityMyGrid Then
+                            mStyle = EditStyle.Normal
+                        End If
+                        If Gallanex.Common.Classes.Activities.ClearActivity(HostApplication, HostFramework, oActivity, Nothing, mStyle) = DialogResult.OK Then
+                            RefreshList()
 
+                        End If
                     End If
-                End If
                 Finally
                     Me.AddHostAppplicationHandlers()
                 End Try
@@ -260,9 +259,9 @@ Partial Public Class usrViewGeneric
             RemoveHostAppplicationHandlers()
             Try
 
-            AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
+                AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, New EventHandlerEntity(AddressOf Activities_EventAfterDelete)
 
-            Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, OActvivityList2)
+                Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, OActvivityList2)
 
             Finally
                 AddHostAppplicationHandlers()

@@ -332,15 +332,15 @@ Partial Public Class usrViewGeneric
             ' uses, so filters it saves are the ones LoadPreferences reads back.
             Using objFilters As New frmOpenFilters(HostApplication, HostFramework, EntityViewMode, EntityTabMode, HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartUpDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName, ApplicationMode)
 
-            If objFilters.ShowDialog = DialogResult.OK Then
-                objFilters.Hide()
-                ' Preferences are reloaded before the options UI and the list are refreshed, so
-                ' both use the filter just chosen rather than the old one.
-                LoadPreferences()
-                RefreshOptionsUI()
-                RefreshList()
-                Return DialogResult.OK
-            End If
+                If objFilters.ShowDialog = DialogResult.OK Then
+                    objFilters.Hide()
+                    ' Preferences are reloaded before the options UI and the list are refreshed, so
+                    ' both use the filter just chosen rather than the old one.
+                    LoadPreferences()
+                    RefreshOptionsUI()
+                    RefreshList()
+                    Return DialogResult.OK
+                End If
             End Using
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "OpenFilters")

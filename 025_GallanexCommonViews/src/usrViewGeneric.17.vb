@@ -177,42 +177,42 @@ Partial Public Class usrViewGeneric
                     Dim IDList As New Dictionary(Of String, String)
                     Dim RowsToDelete As New ArrayList
                     Try
-                    For Each rItem As DataRow In localDataSet.Tables(0).Rows
-                        If RowCountGreaterThan1000 = True Then
-                            ProgressBar.ProgressBar1.PerformStep()
-                            ' DoEvents lets the progress form repaint, and other UI events can
-                            ' also run during the loop.
-                            Application.DoEvents()
-                        End If
-
-                        Dim IDString As String = rItem(WhereString).ToString
-                        ' The first row for each ID is kept. Later rows with that ID have their
-                        ' values merged into it and are queued for removal.
-                        If IDList.ContainsKey(IDString) Then
-                            ' merge rows here....get originals and add missing values
-                            Dim AlreadySeenRows() As DataRow = Nothing
-                            ' The ID column must hold Guids and IDString must parse as one;
-                            ' otherwise Select throws, the outer catch logs it, and the caller
-                            ' gets an empty DataSet.
-                            AlreadySeenRows = localDataSet.Tables(0).Select("(  [" & EntityName & " " & EntityName & "ID] = CONVERT('" & IDString.ToString & "',System.Guid) )")
-                            If AlreadySeenRows.Length > 0 Then
-                                MergeRows("CONTACT", AlreadySeenRows(0), rItem)
+                        For Each rItem As DataRow In localDataSet.Tables(0).Rows
+                            If RowCountGreaterThan1000 = True Then
+                                ProgressBar.ProgressBar1.PerformStep()
+                                ' DoEvents lets the progress form repaint, and other UI events can
+                                ' also run during the loop.
+                                Application.DoEvents()
                             End If
-                            RowsToDelete.Add(rItem)
-                        Else
-                            IDList.Add(IDString, IDString)
-                        End If
 
-                    Next
+                            Dim IDString As String = rItem(WhereString).ToString
+                            ' The first row for each ID is kept. Later rows with that ID have their
+                            ' values merged into it and are queued for removal.
+                            If IDList.ContainsKey(IDString) Then
+                                ' merge rows here....get originals and add missing values
+                                Dim AlreadySeenRows() As DataRow = Nothing
+                                ' The ID column must hold Guids and IDString must parse as one;
+                                ' otherwise Select throws, the outer catch logs it, and the caller
+                                ' gets an empty DataSet.
+                                AlreadySeenRows = localDataSet.Tables(0).Select("(  [" & EntityName & " " & EntityName & "ID] = CONVERT('" & IDString.ToString & "',System.Guid) )")
+                                If AlreadySeenRows.Length > 0 Then
+                                    MergeRows("CONTACT", AlreadySeenRows(0), rItem)
+                                End If
+                                RowsToDelete.Add(rItem)
+                            Else
+                                IDList.Add(IDString, IDString)
+                            End If
 
-                    ' here delete all the rows we have stored
-                    For Each rItem As DataRow In RowsToDelete
-                        localDataSet.Tables(0).Rows.Remove(rItem)
-                    Next
+                        Next
+
+                        ' here delete all the rows we have stored
+                        For Each rItem As DataRow In RowsToDelete
+                            localDataSet.Tables(0).Rows.Remove(rItem)
+                        Next
                     Finally
-                    If RowCountGreaterThan1000 = True Then
-                        ProgressBar.Close()
-                    End If
+                        If RowCountGreaterThan1000 = True Then
+                            ProgressBar.Close()
+                        End If
                     End Try
 
                 End If

@@ -176,12 +176,12 @@ Partial Public Class usrViewGeneric
                                                 ' With no current company the user picks companies;
                                                 ' cancelling the dialog cancels the new item.
                                                 Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
-                                                Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-                                                If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                                    EntityCompanies = Selectform.SelectedCompanies
-                                                Else
-                                                    Exit Sub
-                                                End If
+                                                    Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                                                    If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                                        EntityCompanies = Selectform.SelectedCompanies
+                                                    Else
+                                                        Exit Sub
+                                                    End If
                                                 End Using
 
 
@@ -197,13 +197,13 @@ Partial Public Class usrViewGeneric
                                                 ' With no current group the user picks groups;
                                                 ' cancelling the dialog cancels the new item.
                                                 Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
-                                                Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
+                                                    Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 
-                                                If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                                    EntityGroups = Selectform.SelectedGroups
-                                                Else
-                                                    Exit Sub
-                                                End If
+                                                    If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                                        EntityGroups = Selectform.SelectedGroups
+                                                    Else
+                                                        Exit Sub
+                                                    End If
                                                 End Using
                                             End If
                                         Case GallanexEnumorators.EntityTabMode.opportunity
@@ -265,10 +265,10 @@ Partial Public Class usrViewGeneric
                                                 ' does not stop the new item. The search just moves
                                                 ' on to groups.
                                                 Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
-                                                Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-                                                If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                                    EntityCompanies = Selectform.SelectedCompanies
-                                                End If
+                                                    Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                                                    If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                                        EntityCompanies = Selectform.SelectedCompanies
+                                                    End If
                                                 End Using
 
 
@@ -283,12 +283,12 @@ Partial Public Class usrViewGeneric
                                                     )
                                                 Else
                                                     Using Selectform As New frmSelectGroupCompany(HostFramework, EntityName)
-                                                    Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
+                                                        Selectform.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 
-                                                    If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                                                        EntityGroups = Selectform.SelectedGroups
+                                                        If Selectform.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                                            EntityGroups = Selectform.SelectedGroups
 
-                                                    End If
+                                                        End If
                                                     End Using
                                                 End If
                                             End If

@@ -392,12 +392,15 @@ Partial Public Class usrViewGeneric
 
             Select Case HostTableName
                 Case ACTData.ACTTableName.Activity
-                    ' Activity notifications are suspended around the bulk change and resumed only
-                    ' after RefreshList. Opportunities are changed without suspending.
+                    ' Activity notifications are suspended around the bulk change and resumed after
+                    ' RefreshList, also when either fails. Opportunities are changed without suspending.
                     HostFramework.Activities.SuspendNotification()
-                    Classes.Activities.ChangeActivities(HostApplication, HostFramework, GetActivityListSelected(True), String.Empty)
-                    RefreshList()
-                    HostFramework.Activities.ResumeNotification()
+                    Try
+                        Classes.Activities.ChangeActivities(HostApplication, HostFramework, GetActivityListSelected(True), String.Empty)
+                        RefreshList()
+                    Finally
+                        HostFramework.Activities.ResumeNotification()
+                    End Try
                 Case ACTData.ACTTableName.Opportunity
                     Classes.Opportunities.ChangeValues(HostFramework, GetOpportunityListSelected(True), String.Empty)
                     RefreshList()
@@ -405,7 +408,6 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             LogError.Write(ex, "SubItemChangeValues")
-            If HostTableName = ACTData.ACTTableName.Activity Then HostFramework.Activities.ResumeNotification()
 
         End Try
 

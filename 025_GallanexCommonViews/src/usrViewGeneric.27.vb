@@ -106,11 +106,8 @@ Partial Public Class usrViewGeneric
                 ' Host application event notifications.
                 AddHostAppplicationHandlers()
 
-                ' The progress bar is hidden if it was shown, and released.
-                If oProgressBar.Visible Then
-                    oProgressBar.Visible = False
-                End If
-                oProgressBar.Dispose()
+                ' The progress bar is closed (hidden if it was shown) and released.
+                oProgressBar.Close()
 
                 ' Update the list view list.
                 RefreshList()
@@ -140,29 +137,29 @@ Partial Public Class usrViewGeneric
                 RemoveHostAppplicationHandlers()
                 Try
 
-                ' Routine to receive the event notifications from the activities.
-                AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
+                    ' Routine to receive the event notifications from the activities.
+                    AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
 
-                ' Clear the activity.
-                If oActivity.IsCleared Then
-                    If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, oActivity) = Windows.Forms.DialogResult.OK Then
-                        ' Update the ListView.
-                        RefreshList()
-                    End If
-                Else
+                    ' Clear the activity.
+                    If oActivity.IsCleared Then
+                        If Gallanex.Common.Classes.Activities.UnClearActivity(HostApplication, oActivity) = Windows.Forms.DialogResult.OK Then
+                            ' Update the ListView.
+                            RefreshList()
+                        End If
+                    Else
 
-                    Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, oActivity.TypeName)
-                    ' FirstSteps and Tempest view modes replace the edit style configured for the
-                    ' activity type with Private.
-                    If Me.EntityViewMode = EntityViewMode.FirstSteps Or Me.EntityViewMode = EntityViewMode.Tempest Then
-                        oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.[Private]
-                    End If
+                        Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, oActivity.TypeName)
+                        ' FirstSteps and Tempest view modes replace the edit style configured for the
+                        ' activity type with Private.
+                        If Me.EntityViewMode = EntityViewMode.FirstSteps Or Me.EntityViewMode = EntityViewMode.Tempest Then
+                            oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.[Private]
+                        End If
 
-                    If Gallanex.Common.Classes.Activities.ClearActivity(HostApplication, Me.HostFramework, oActivity, Nothing, oEditStyle) = Windows.Forms.DialogResult.OK Then
-                        ' Update the ListView.
-                        RefreshList()
+                        If Gallanex.Common.Classes.Activities.ClearActivity(HostApplication, Me.HostFramework, oActivity, Nothing, oEditStyle) = Windows.Forms.DialogResult.OK Then
+                            ' Update the ListView.
+                            RefreshList()
+                        End If
                     End If
-                End If
 
                 Finally
                     ' Host application event notifications.
@@ -193,10 +190,10 @@ Partial Public Class usrViewGeneric
             RemoveHostAppplicationHandlers()
             Try
 
-            ' Routine to receive the event notifications from the activities.
-            AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
+                ' Routine to receive the event notifications from the activities.
+                AddHandler Gallanex.Common.Classes.Activities.EventAfterDelete, AddressOf Me.Activities_EventAfterDelete
 
-            Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, oActivitiesToClear)
+                Gallanex.Common.Classes.Activities.ClearActivities(HostApplication, HostFramework, oActivitiesToClear)
 
             Finally
                 ' Host application event notifications.
@@ -535,12 +532,12 @@ Partial Public Class usrViewGeneric
                 Dim frmNoteEdit As New Gallanex.Common.Views.frmRecordNote(HostApplication, HostFramework, Preferences, oNote)
                 Try
 
-                If frmNoteEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    If frmNoteEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                    ' Update the ListView.
-                    RefreshList()
+                        ' Update the ListView.
+                        RefreshList()
 
-                End If
+                    End If
                 Finally
                     EditingActive = False
                     frmNoteEdit.Dispose()

@@ -45,20 +45,20 @@ Partial Public Class usrViewGeneric
       Using frm As frmOpenFilters = New frmOpenFilters(HostApplication, HostFramework, _
                                      EntityViewMode, EntityTabMode, HostApplicationType, HostTableName, _
                                  EntityName, Preferences, RuntimeMode, StartUpDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName)
-      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-        frm.Hide()
-        ' Preferences are reloaded before the date range is read, so the range comes from the
-        ' filter just opened.
-        LoadPreferences()
-        RefreshOptionsUI()
-        Dim DateRange As String = PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateRange")
-        ' An empty saved range selects row 0. Otherwise the stored string becomes the row index.
-        GridEX_DateRange.Row = IIf(DateRange = String.Empty, 0, DateRange)
-        RefreshList()
-        ' Only an OK dialog returns OK. Cancel or a logged exception returns the default value,
-        ' DialogResult.None.
-        Return Windows.Forms.DialogResult.OK
-      End If
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+          frm.Hide()
+          ' Preferences are reloaded before the date range is read, so the range comes from the
+          ' filter just opened.
+          LoadPreferences()
+          RefreshOptionsUI()
+          Dim DateRange As String = PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateRange")
+          ' An empty saved range selects row 0. Otherwise the stored string becomes the row index.
+          GridEX_DateRange.Row = IIf(DateRange = String.Empty, 0, DateRange)
+          RefreshList()
+          ' Only an OK dialog returns OK. Cancel or a logged exception returns the default value,
+          ' DialogResult.None.
+          Return Windows.Forms.DialogResult.OK
+        End If
       End Using
     Catch ex As Exception
       LogError.Write(ex, "OpenFilters")
