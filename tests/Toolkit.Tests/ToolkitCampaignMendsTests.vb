@@ -35,7 +35,9 @@ Public Class ToolkitCampaignMendsTests
 
     ''' <summary>
     ''' In plain-link mode (no WordPress site), OK with the text to show filled in closes the dialog with OK; no
-    ''' sitemap is asked for. Run on a thread of its own, so the watcher that closes a refusal's message box ends with it.
+    ''' sitemap is asked for. Run on a thread of its own, so the watcher that closes a refusal's message box ends with it:
+    ''' the watcher starts once the dialog is shown, as a timer started on a thread without a window yet runs on the next
+    ''' test's thread instead (Mono) and closes its message boxes.
     ''' </summary>
     <Fact>
     Public Sub PlainLinkOkReturnsOk()
@@ -44,9 +46,9 @@ Public Class ToolkitCampaignMendsTests
         Dim Failure As Exception = Nothing
         Dim Worker As New Threading.Thread(Sub()
                                                Try
-                                                   ReportDataTests.OnWindow("MessageBoxForm", Sub(F) F.Close())
                                                    Using Link As New frmCampaignLink(App, App.ActFramework, ACTData.ACTTableName.Contacts, "", False)
                                                        Link.Show()
+                                                       ReportDataTests.OnWindow("MessageBoxForm", Sub(F) F.Close())
                                                        Link.innerLink = "See our offer"
                                                        CType(CampaignTests.Part(Link, "uiBtnWP"), Button).PerformClick()
                                                        Result = Link.DialogResult
