@@ -167,12 +167,13 @@ Public Class ImpactTests
             Dim Contact As Act.Framework.Contacts.Contact = App.ActFramework.Contacts.GetMyRecord()
             Dim Before As Integer = App.ActFramework.Histories.GetHistories(Nothing, Contact).Count
             Dim Window As New Gallanex.UI.Impact.frmPhoneTextMessage(App, App.ActFramework, Nothing, "555-0100", Contact)
-            Host.OnWindows("frmPhoneTextMessage", New Action(Of Form)(Sub(F)
-                                                                          Host.Find(F, "txtMessage").Text = "Running late, there at ten."
-                                                                          CType(Host.Find(F, "btnSend"), Button).PerformClick()
-                                                                      End Sub),
-                           "MessageBox", DialogResult.OK)
-            Assert.Equal(DialogResult.OK, Window.ShowDialog(App))
+            Using Host.OnWindows("frmPhoneTextMessage", New Action(Of Form)(Sub(F)
+                                                                                Host.Find(F, "txtMessage").Text = "Running late, there at ten."
+                                                                                CType(Host.Find(F, "btnSend"), Button).PerformClick()
+                                                                            End Sub),
+                                 "MessageBox", DialogResult.OK)
+                Assert.Equal(DialogResult.OK, Window.ShowDialog(App))
+            End Using
             Dim After = App.ActFramework.Histories.GetHistories(Nothing, Contact).Cast(Of Act.Framework.Histories.History).ToList()
             Assert.Equal(Before + 1, After.Count)
             Assert.Contains(After, Function(H) H.Regarding = "Text message to 555-0100" AndAlso H.Details.Contains("there at ten"))

@@ -25,8 +25,9 @@ Public Class TabIndicatorsSettingsTests
                                                                CType(Host.Find(F, Wanted), RadioButton).Checked = True
                                                                CType(Host.Find(F, "btnOK"), Button).PerformClick()
                                                            End Sub))
-            Host.OnWindows("MessageBox", DialogResult.OK)   ' an error box in its place (then the test fails, not hangs)
-            Item.PerformClick()
+            Using Host.OnWindows("MessageBox", DialogResult.OK)   ' an error box in its place (then the test fails, not hangs)
+                Item.PerformClick()
+            End Using
             Assert.NotNull(Wanted)
             Host.OnWindows("frmAbout", New Action(Of Form)(Sub(F)
                                                                Reopened = CType(Host.Find(F, "chkOptionIconsContacts"), CheckBox).Checked AndAlso CType(Host.Find(F, Wanted), RadioButton).Checked

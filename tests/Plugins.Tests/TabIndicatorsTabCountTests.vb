@@ -23,8 +23,9 @@ Public Class TabIndicatorsTabCountTests
                                                                CType(Host.Find(F, "chkDisplayGenricCountContacts"), CheckBox).Checked = True
                                                                CType(Host.Find(F, "btnOK"), Button).PerformClick()
                                                            End Sub))
-            Host.OnWindows("MessageBox", DialogResult.OK)   ' an error box in its place (then the test fails, not hangs)
-            Host.MenuItem(App, Gallanex.Custom.TabIndicators.TabIndicators.Gallanex_URN_ViewName).PerformClick()
+            Using Host.OnWindows("MessageBox", DialogResult.OK)   ' an error box in its place (then the test fails, not hangs)
+                Host.MenuItem(App, Gallanex.Custom.TabIndicators.TabIndicators.Gallanex_URN_ViewName).PerformClick()
+            End Using
             Dim Tabs As TabControl = CType(Host.Find(App.CurrentView, "Tabs"), TabControl)
             Assert.Equal("Opportunities (1)", Tabs.TabPages("opportunityTab").Text)
         End Using
