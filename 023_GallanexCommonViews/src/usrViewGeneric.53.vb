@@ -78,8 +78,9 @@ Partial Public Class usrViewGeneric
     ''' </summary>
     ''' <remarks></remarks>
     Friend Sub OpenDialogPrint(ByVal CreateTypeDefault As Integer)
-        Dim oCursor As Cursor
+        Dim oCursor As Cursor = Nothing
         Dim bUseSettingForAllRows As Boolean
+        Dim bHandlersRemoved As Boolean = False
 
         ' The caller gets no result. Any exception that escapes the per-row handling is logged
         ' here and ends the rest of the merge.
@@ -96,6 +97,7 @@ Partial Public Class usrViewGeneric
                 ' Host application handlers stay detached for the whole merge and are attached
                 ' again only after the loop.
                 RemoveHostAppplicationHandlers()
+                bHandlersRemoved = True
                 'progress bar
                 oProgressBar = Nothing
 
@@ -187,7 +189,7 @@ Partial Public Class usrViewGeneric
                     End Select
 
                     ' Create a new windows for the new entity.
-                    Dim oDialogPrintEntity As New frmDialogPrintEntity(HostApplication, HostFramework, _
+                    Using oDialogPrintEntity As New frmDialogPrintEntity(HostApplication, HostFramework, _
                                                                        EntityViewMode, EntityTabMode, HostTableName, _
                                                                        String.Empty, Nothing, _
                                                                        oCurrentEntity, EntityManager, oParentItem, oParentManager, EntityList, EntityManager, _
@@ -251,20 +253,15 @@ Partial Public Class usrViewGeneric
                         'Do nothing
                     End Try
 
+                    End Using
                 Next
 
-                ' The progress window is closed only on this normal path. An exception caught
-                ' by the outer handler leaves it open.
-                If Not oProgressBar Is Nothing Then oProgressBar.Close()
-
-                AddHostAppplicationHandlers()
+                ' The progress window is closed after the loop, also when an exception reaches
+                ' the outer handler.
 
                 ' For MDI children nothing extra happens after the merge.
                 If ComponentStyle = ComponentStyle.MDIChild Then
                 End If
-
-                'set cursor back to normal
-                Cursor.Current = oCursor
 
             End If
 
@@ -272,6 +269,15 @@ Partial Public Class usrViewGeneric
             ' Errors from this method are logged under the name MergeDocument, not
             ' OpenDialogPrint.
             LogError.Write(ex, "MergeDocument")
+        Finally
+            If bHandlersRemoved Then
+                If Not oProgressBar Is Nothing Then oProgressBar.Close()
+
+                AddHostAppplicationHandlers()
+
+                'set cursor back to normal
+                Cursor.Current = oCursor
+            End If
         End Try
 
     End Sub
@@ -346,6 +352,8 @@ Partial Public Class usrViewGeneric
 #Region "GridEX Handlers"
 
 
+    Private ReadOnly mBackColorChangedHandler As EventHandler = AddressOf sssss
+
     Private Sub sssss()
         Dim sValue As String = ""
     End Sub
@@ -363,7 +371,7 @@ Partial Public Class usrViewGeneric
             RemoveGridEXHandlers()
 
             'Errors
-            AddHandler usrGridExGeneric.GridEX.BackColorChanged, AddressOf sssss
+            AddHandler usrGridExGeneric.GridEX.BackColorChanged, mBackColorChangedHandler
 
             AddHandler usrGridExGeneric.GridEX.MouseDown, AddressOf Me.GridEX1_MouseDown
             AddHandler usrGridExGeneric.GridEX.MouseMove, AddressOf Me.GridEX1_MouseMove
@@ -438,6 +446,8 @@ Partial Public Class usrViewGeneric
         Try
 
 
+            RemoveHandler usrGridExGeneric.GridEX.BackColorChanged, mBackColorChangedHandler
+
             RemoveHandler usrGridExGeneric.GridEX.MouseDown, AddressOf Me.GridEX1_MouseDown
             RemoveHandler usrGridExGeneric.GridEX.MouseMove, AddressOf Me.GridEX1_MouseMove
 
@@ -481,6 +491,7 @@ Partial Public Class usrViewGeneric
             'header event
             RemoveHandler usrGridExGeneric.GridEX.ColumnMoved, AddressOf Me.GridEX1_ColumnMoved
             RemoveHandler usrGridExGeneric.GridEX.ColumnAutoSize, AddressOf Me.GridEX1_ColumnAutoSize
+            RemoveHandler usrGridExGeneric.GridEX.SizingColumn, AddressOf Me.GridEX1_SizingColumn
             RemoveHandler usrGridExGeneric.GridEX.ColumnVisibleChanged, AddressOf Me.GridEX1_ColumnVisibleChanged
 
             RemoveHandler usrGridExGeneric.GridEX.FormattingRow, AddressOf Me.GridEX_FormattingRow
@@ -514,6 +525,7 @@ Partial Public Class usrViewGeneric
 
             'bound check
             If iOrder > usrGridExGeneric.GridEX.RowCount Then Exit Sub
+            If iOrder < 0 Then Exit Sub
 
             'set the GridEX Value
             Dim SubEntityFieldDescriptor As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
@@ -541,7 +553,7 @@ Partial Public Class usrViewGeneric
         Catch exPerm As Act.Framework.PermissionDeniedException
             MessageBox.Show(exPerm.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As System.Exception
-            'do nothing
+            LogError.Write(ex, "GridExRowMoveUp")
         End Try
 
 

@@ -56,7 +56,7 @@ Partial Public Class usrViewGeneric
             ' the same casing.
             Dim entFilterFieldnameUpper As String = PositionInListColumnKey.ToUpper
             myindex = CInt(Me.usrGridExGeneric.GridEX.GetRow.DataRow.item(entFilterFieldnameUpper) - 1)
-            If myindex <= Me.usrGridExGeneric.GridEX.RowCount Then
+            If myindex >= 0 AndAlso myindex <= Me.usrGridExGeneric.GridEX.RowCount Then
                 ' If no field has the alias PositionInList, nothing changes, neither in the
                 ' grid nor in the entity.
                 Dim entFilterField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
@@ -71,7 +71,7 @@ Partial Public Class usrViewGeneric
         Catch ex As PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
-
+            LogError.Write(ex, "GridExRowMoveUp")
         End Try
 
 

@@ -262,13 +262,15 @@ Partial Public Class usrViewGeneric
 #Region " Document Merge Methods . "
 
     Friend Sub OpenDialogPrint(ByVal CreateTypeDefault As Integer)
-        Dim cursorCurrent As Cursor
+        Dim cursorCurrent As Cursor = Nothing
+        Dim bHandlersRemoved As Boolean = False
         Try
             If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
                 MessageBox.Show("Please select a row from the list to merge into the template.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Else
                 '--- Clear host handlers
                 Me.RemoveHostAppplicationHandlers()
+                bHandlersRemoved = True
 
                 ' The progress bar is shown only for more than 5 selected items. Its Maximum is
                 ' the full selection count, so non-record rows leave it short of full.
@@ -328,7 +330,7 @@ Partial Public Class usrViewGeneric
                         End Select
 
                         '--- Document Merge Window.
-                        Dim oPrint As New frmDialogPrintEntity(Me.HostFramework, _
+                        Using oPrint As New frmDialogPrintEntity(Me.HostFramework, _
                                                                Me.EntityViewMode, _
                                                                Me.EntityTabMode, _
                                                                CStr(Me.HostTableName), _
@@ -377,21 +379,24 @@ Partial Public Class usrViewGeneric
                                 oPrint.PrintDocument()
                             End If
                         End If
+                        End Using
 
 
                     Else
                         If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then MessageBox.Show("Please select a row from the list to merge into the template.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     End If
                 Next
-
+            End If
+        Catch ex As Exception
+            LogError.Write(ex, "MergeDocument")
+        Finally
+            If bHandlersRemoved Then
                 If oProgressBar IsNot Nothing Then oProgressBar.Close()
 
                 Me.AddHostAppplicationHandlers()
 
                 Cursor.Current = cursorCurrent
             End If
-        Catch ex As Exception
-            LogError.Write(ex, "MergeDocument")
         End Try
     End Sub
 

@@ -70,6 +70,8 @@ Partial Public Class usrViewGeneric
 #Region "++++++++++++++++++++++++ PRINT SINGLE ++++++++++++++++++++++++"
 
   Friend Sub OpenDialogPrint(ByVal CreateTypeDefault As Integer)
+    Dim bHandlersRemoved As Boolean = False
+    Dim oCursor As Cursor = Cursor.Current
     Try
       ' An empty selection shows a message and returns before any logon or handler change.
       If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -88,6 +90,7 @@ Partial Public Class usrViewGeneric
         ' Host application handlers stay detached while records are resolved and merged, and are
         ' attached again once the loop ends.
         RemoveHostAppplicationHandlers()
+        bHandlersRemoved = True
 
         ' set up
         If usrGridExGeneric.GridEX.SelectedItems.Count > 5 Then
@@ -100,8 +103,7 @@ Partial Public Class usrViewGeneric
           oProgressBar.Refresh()
         End If
 
-        ' The cursor is saved here and put back after the loop.
-        Dim oCursor As Cursor = Cursor.Current
+        ' The cursor saved on entry is put back after the loop, also when an exception ends it.
         Cursor.Current = Cursors.WaitCursor
 
         ' set up
@@ -167,7 +169,7 @@ Partial Public Class usrViewGeneric
 
             End Select
 
-            Dim oForm As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(HostApplication, HostFramework, _
+            Using oForm As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(HostApplication, HostFramework, _
                                                                             EntityViewMode, _
                                                                                   EntityTabMode, HostTableName, String.Empty, Nothing, _
                                                                                   oSelectedSubEntity, EntityManager, _
@@ -191,6 +193,7 @@ Partial Public Class usrViewGeneric
             Else
               oForm.PrintDocument()
             End If
+            End Using
           ElseIf usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
             Windows.Forms.MessageBox.Show("Please select a row from the list to merge into the template.", _
                                                             "Gallanex.UI.Impact.v5",
@@ -198,15 +201,17 @@ Partial Public Class usrViewGeneric
           End If
         Next
 
-        ' remove      
-        If Not oProgressBar Is Nothing Then oProgressBar.Close()
-        AddHostAppplicationHandlers()
-        Cursor.Current = oCursor
-
       End If
 
     Catch ex As Exception
       LogError.Write(ex, "MergeDocument")
+    Finally
+      ' remove      
+      If bHandlersRemoved Then
+        If Not oProgressBar Is Nothing Then oProgressBar.Close()
+        AddHostAppplicationHandlers()
+        Cursor.Current = oCursor
+      End If
     End Try
   End Sub
 
@@ -373,7 +378,7 @@ Partial Public Class usrViewGeneric
       ' The move-up target is the stored position minus one. For example, a row at position 3
       ' moves to 2.
       NewPostion = usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) - 1
-      If NewPostion <= usrGridExGeneric.GridEX.RowCount Then
+      If NewPostion >= 0 AndAlso NewPostion <= usrGridExGeneric.GridEX.RowCount Then
         ' The field is found by its alias. If no field has that alias, neither the grid nor the
         ' record changes.
         Dim Field As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
@@ -387,10 +392,11 @@ Partial Public Class usrViewGeneric
         End If
       End If
     Catch ex As Act.Framework.PermissionDeniedException
-      ' Permission errors are shown to the user. Any other failure in the move ends it without a
-      ' message.
+      ' Permission errors are shown to the user. Any other failure in the move ends it and is
+      ' logged.
       MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
-    Catch
+    Catch ex As Exception
+      LogError.Write(ex, "GridExRowMoveUp")
     End Try
   End Sub
 
