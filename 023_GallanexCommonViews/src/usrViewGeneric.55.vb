@@ -224,7 +224,7 @@ Partial Public Class usrViewGeneric
                             If CustomSubEntityRelations.isActivityAttachedToProject(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, Me.GetActivity(Me.usrGridExGeneric.GridEX.GetRow), EntityManagerProject, EntityManagerRelations) Then
                                 bbOpenParent.Enabled = True
                             Else
-                                bbOpenParent.Enabled = True
+                                bbOpenParent.Enabled = False
                             End If
                             bbAttachToParent.Enabled = True
                             bbAttachToParent.Caption = "Attach To " + Strings.ProperCase(EntityManagerProject.ManagedEntity.Name) + "..."
