@@ -52,10 +52,21 @@ Partial Public Class usrViewGeneric
 
     Friend Sub SetMenuConditionsGeneric(ByVal ShowingPopup As Boolean)
         Try
-            ' Both early exits leave every menu item and the navigation bar exactly as the last
-            ' call left them.
+            ' The logged-off exit leaves every menu item and the navigation bar exactly as the
+            ' last call left them. With no current row the record commands are disabled and the
+            ' navigation bar is refreshed.
             If HostFramework.IsLoggedOn = False Then Exit Sub
-            If Me.usrGridExGeneric.GridEX.GetRow Is Nothing Then Exit Sub
+            If Me.usrGridExGeneric.GridEX.GetRow Is Nothing Then
+                bbEdit.Enabled = False
+                bbDuplicate.Enabled = False
+                bbDuplicateWithOptions.Enabled = False
+                bbDelete.Enabled = False
+                bbOpenParent.Enabled = False
+                bbAttachToParent.Enabled = False
+                bbMarkSelected.Enabled = False
+                UpdateNavigationBar()
+                Exit Sub
+            End If
 
             If Preferences.GetValue("Toolbar.Visible") = "TRUE" Then
                 bbViewToolbar.Caption = "Hide Toolbar"
@@ -258,8 +269,8 @@ Partial Public Class usrViewGeneric
 
     ''' <summary>
     ''' Fills the totals row from the first row of dtTotalRows. Only visible aggregate columns whose
-    ''' DataMember starts with the upper-cased entity name are filled. Any error is swallowed, so
-    ''' the row can end up partly filled.
+    ''' DataMember starts with the upper-cased entity name are filled. Errors are logged, and a
+    ''' column whose value cannot be formatted keeps its raw value.
     ''' </summary>
     Private Sub RefreshTotalRow(ByRef cRow As GridEXRow)
         Try
@@ -276,17 +287,21 @@ Partial Public Class usrViewGeneric
                                     If dtTotalRows.Rows(0).Item(cColumn.DataMember) IsNot DBNull.Value Then
                                         ' The raw value is written first and then replaced by the
                                         ' formatted text. If Convert.ToDecimal throws, the raw
-                                        ' value stays, and because the Catch is outside the loop,
-                                        ' the columns after it are not filled.
+                                        ' value stays, the error is logged, and the columns after
+                                        ' it are still filled.
                                         cRow.Cells(cColumn).Text = dtTotalRows.Rows(0).Item(cColumn.DataMember)
                                         ' A "D" format, in any case, is shown as "n0" in the
                                         ' current culture. For example, 12345 becomes "12,345" in
                                         ' en-US.
-                                        If cColumn.FormatString.ToUpper = "D" Then
-                                            cRow.Cells(cColumn).Text = Convert.ToDecimal(dtTotalRows.Rows(0).Item(cColumn.DataMember)).ToString("n0", System.Globalization.CultureInfo.CurrentCulture)
-                                        Else
-                                            cRow.Cells(cColumn).Text = Convert.ToDecimal(dtTotalRows.Rows(0).Item(cColumn.DataMember)).ToString(cColumn.FormatString, System.Globalization.CultureInfo.CurrentCulture)
-                                        End If
+                                        Try
+                                            If cColumn.FormatString.ToUpper = "D" Then
+                                                cRow.Cells(cColumn).Text = Convert.ToDecimal(dtTotalRows.Rows(0).Item(cColumn.DataMember)).ToString("n0", System.Globalization.CultureInfo.CurrentCulture)
+                                            Else
+                                                cRow.Cells(cColumn).Text = Convert.ToDecimal(dtTotalRows.Rows(0).Item(cColumn.DataMember)).ToString(cColumn.FormatString, System.Globalization.CultureInfo.CurrentCulture)
+                                            End If
+                                        Catch ex As Exception
+                                            LogError.Write(ex, Me.Name + ".RefreshTotalRow")
+                                        End Try
                                     End If
                                 Case AggregateFunction.None
 
@@ -295,8 +310,8 @@ Partial Public Class usrViewGeneric
                     End If
                 Next
             End If
-        Catch
-
+        Catch ex As Exception
+            LogError.Write(ex, Me.Name + ".RefreshTotalRow")
         End Try
     End Sub
 

@@ -140,7 +140,7 @@ Partial Public Class usrViewGeneric
 
                                 Case Else
                                     cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 1, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, value1))
-                                    cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, value2))
+                                    cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 1, actField, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, value2))
 
                             End Select
 
@@ -703,7 +703,7 @@ Partial Public Class usrViewGeneric
                                     If (IsDate(value1) = True) Then
                                         ' The typed date is passed as short-date text without a
                                         ' day offset.
-                                        cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThan, Date.Parse(value1.ToString).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
+                                        cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, Date.Parse(value1.ToString).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))
 
                                     Else
                                         cListLookupCriteria.Add(New Criteria(Act.Framework.Lookups.LogicalOperator.And, 0, 0, actField, Act.Framework.Lookups.OperatorEnum.GreaterOrLessThan, Now.Date.AddDays(-Convert.ToInt32(value1)).ToShortDateString, Act.Framework.Lookups.ValueEnum.LeftValue))

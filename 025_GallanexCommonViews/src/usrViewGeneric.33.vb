@@ -102,8 +102,8 @@ Partial Public Class usrViewGeneric
             ' previous state while logged off.
             If Not HostFramework.IsLoggedOn Then Exit Sub
 
-            ' With no current row, every command below keeps whatever state and text it last had.
-            ' Only the navigation bar is updated.
+            ' With no current row the record commands are disabled, and the navigation bar is
+            ' updated.
             If Not usrGridExGeneric.GridEX.GetRow Is Nothing Then
                 ' The value must be exactly "TRUE". Any other value, including different casing,
                 ' shows the "Show Toolbar" label.
@@ -252,6 +252,13 @@ Partial Public Class usrViewGeneric
                     Me.mnuCollapse.Visible = Janus.Windows.UI.InheritableBoolean.True
                 End If
 
+            Else
+                mnuEntityEdit.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuEntityDuplicate.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuEntityDelete.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuOpenParent.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuAttachToParent.Enabled = Janus.Windows.UI.InheritableBoolean.False
+                mnuMarkSelected.Enabled = Janus.Windows.UI.InheritableBoolean.False
             End If
 
             UpdateNavigationBar()
