@@ -97,8 +97,9 @@ Partial Public Class usrViewGeneric
 
                         Dim currentHistory As Act.Framework.Histories.History = GetHistory(Me.usrGridExGeneric.GridEX.GetRow)
                         If currentHistory IsNot Nothing Then
-                            Dim frmrec As New frmRecordHistory(HostApplication, HostFramework, Preferences, currentHistory)
-                            frmrec.ShowDialog()
+                            Using frmrec As New frmRecordHistory(HostApplication, HostFramework, Preferences, currentHistory)
+                                frmrec.ShowDialog()
+                            End Using
                             lookupFound = True
                         End If
 
@@ -150,8 +151,9 @@ Partial Public Class usrViewGeneric
                         Dim currentHistory As Act.Framework.Histories.History = GetHistory(Me.usrGridExGeneric.GridEX.GetRow)
 
                         If currentHistory IsNot Nothing Then
-                            Dim frmrec As New frmRecordHistory(HostApplication, HostFramework, Preferences, currentHistory)
-                            frmrec.ShowDialog()
+                            Using frmrec As New frmRecordHistory(HostApplication, HostFramework, Preferences, currentHistory)
+                                frmrec.ShowDialog()
+                            End Using
                             lookupFound = True
                         End If
 

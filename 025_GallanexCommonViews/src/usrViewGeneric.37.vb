@@ -79,8 +79,9 @@ Partial Public Class usrViewGeneric
                 If GotObject = False Then
                     Dim HisAct As Act.Framework.Histories.History = Gallanex.Common.Classes.Histories.GetHistoryByGuid(HostFramework, New Guid(FieldValue.ToString))
                     If HisAct IsNot Nothing Then
-                        Dim frmShowHistory As New frmRecordHistory(HostApplication, HostFramework, Preferences, HisAct)
-                        frmShowHistory.ShowDialog()
+                        Using frmShowHistory As New frmRecordHistory(HostApplication, HostFramework, Preferences, HisAct)
+                            frmShowHistory.ShowDialog()
+                        End Using
                         GotObject = True
                     End If
                 End If
@@ -98,8 +99,9 @@ Partial Public Class usrViewGeneric
                 If GotObject = False Then
                     Dim HisAct As Act.Framework.Histories.History = Gallanex.Common.Classes.Histories.GetHistoryByGuid(HostFramework, New Guid(FieldValue.ToString))
                     If HisAct IsNot Nothing Then
-                        Dim frmShowHistory As New frmRecordHistory(HostApplication, HostFramework, Preferences, HisAct)
-                        frmShowHistory.ShowDialog()
+                        Using frmShowHistory As New frmRecordHistory(HostApplication, HostFramework, Preferences, HisAct)
+                            frmShowHistory.ShowDialog()
+                        End Using
                         GotObject = True
                     End If
                 End If
