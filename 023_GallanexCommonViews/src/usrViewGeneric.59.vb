@@ -228,7 +228,7 @@ Partial Public Class usrViewGeneric
                     opp.Update()
                 End If
 
-            ElseIf TypeOf e.Column.Tag Is MutableEntityFieldDescriptor Then
+            ElseIf TypeOf e.Column.Tag Is MutableEntityFieldDescriptor AndAlso Not TypeOf e.Column.Tag Is NoteFieldDescriptor AndAlso Not TypeOf e.Column.Tag Is HistoryFieldDescriptor Then
                 Dim opp As Opportunity = GetOpportunity(usrGridExGeneric.GridEX.CurrentRow)
                 If Not opp Is Nothing Then
                     Dim fa As MutableEntityFieldDescriptor = CType(e.Column.Tag, MutableEntityFieldDescriptor)
