@@ -57,9 +57,13 @@ Partial Public Class usrViewGeneric
 
 			End Try
 
-			' With no selection the handler leaves here. The menu conditions and the
-			' "Selected" label are not refreshed.
-			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then Exit Sub
+			' With no selection the handler refreshes the menu conditions and the
+			' "Selected" label, then leaves here.
+			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+				SetMenuConditions(False)
+				lblSelectedText.Text = "Selected " & usrGridExGeneric.GridEX.SelectedItems.Count.ToString
+				Exit Sub
+			End If
 
 			If HostApplicationType = Gallanex.Common.Utilities.GallanexEnumorators.HostApplicationType.Framework Then
 
@@ -392,7 +396,7 @@ Partial Public Class usrViewGeneric
 									' The path comes from the "DOCUMENT AttachmentFileName"
 									' column. File.Exists returns False for an empty or
 									' invalid path instead of throwing.
-									Dim filePath As String = focusedDataRow("DOCUMENT AttachmentFileName")
+									Dim filePath As String = Convert.ToString(focusedDataRow("DOCUMENT AttachmentFileName"))
 
 									If File.Exists(filePath) Then
 

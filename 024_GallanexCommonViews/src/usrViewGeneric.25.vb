@@ -79,9 +79,13 @@ Partial Public Class usrViewGeneric
     Private Sub GridEX1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Try
-            ' An empty selection changes no host record, raises no event and leaves the label
-            ' showing its last count.
-            If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then Exit Sub
+            ' An empty selection changes no host record and raises no event; the menu conditions
+            ' and the label are refreshed.
+            If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+                SetMenuConditions()
+                lblSelectedText.Text = "Selected " & usrGridExGeneric.GridEX.SelectedItems.Count.ToString
+                Exit Sub
+            End If
 
             If HostApplicationType = Gallanex.Common.Utilities.GallanexEnumorators.HostApplicationType.ACT Then
                 Select Case HostTableName

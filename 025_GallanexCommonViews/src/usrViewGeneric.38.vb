@@ -37,9 +37,11 @@ Partial Public Class usrViewGeneric
     ''' </summary>
     Private Sub GridEX1_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            ' With nothing selected the handler stops here: host state, tags and the count label
-            ' all stay as they were.
+            ' With nothing selected the handler refreshes the menu conditions and the count label,
+            ' then stops here: host state and tags stay as they were.
             If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
+                SetMenuConditions(False)
+                lblSelectedText.Text = "Selected " & usrGridExGeneric.GridEX.SelectedItems.Count.ToString
                 Exit Sub
             End If
 
