@@ -167,7 +167,7 @@ Partial Public Class usrViewGeneric
                     Next
                 ElseIf TypeOf criterium.Property Is Framework.Opportunities.OpportunityFieldDescriptor Then
                     ' Opportunity terms are table-qualified, OPPORTUNITY.[alias], unlike the
-                    ' "[OPPORTUNITY alias]" form of the general mutable-entity branch below.
+                    ' "[<EntityName> alias]" form of the general mutable-entity branch below.
                     tempColumn = usrGridExGeneric.GridEX.RootTable.Columns("OPPORTUNITY " & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias)
                     If tempColumn Is Nothing Then tempColumn = usrGridExGeneric.GridEX.RootTable.Columns("OPPORTUNITY " & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).DisplayName)
                     If tempColumn IsNot Nothing Then
@@ -197,12 +197,12 @@ Partial Public Class usrViewGeneric
                 ElseIf TypeOf criterium.Property Is Framework.MutableEntities.MutableEntityFieldDescriptor Then
 
                     ' Any mutable-entity descriptor not matched above is written with the
-                    ' OPPORTUNITY prefix, whatever EntityName is.
+                    ' EntityName prefix.
                     For Each tempColumn In usrGridExGeneric.GridEX.RootTable.Columns
                         If tempColumn.Visible Then
                             If TypeOf tempColumn.Tag Is Framework.MutableEntities.MutableEntityFieldDescriptor Then
                                 If CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias IsNot Nothing Then
-                                    sortText += IIf(sortText <> String.Empty, ", ", "") & "[OPPORTUNITY " & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias & _
+                                    sortText += IIf(sortText <> String.Empty, ", ", "") & "[" & EntityName & " " & CType(criterium.Property, Framework.MutableEntities.MutableEntityFieldDescriptor).Alias & _
                                     "]" & IIf(criterium.Order = ComponentModel.ListSortDirection.Ascending, " ASC ", " DESC ")
                                     Exit For
                                 End If

@@ -123,9 +123,9 @@ Partial Public Class usrViewGeneric
                 col.SortIndicator = SortIndicator.None
             Next
 
-            ' The key starts with its constructor's default order. In list view, and wherever
-            ' a branch flips from newSort itself, a click on the column that is already first
-            ' gets the opposite of this default rather than the opposite of the stored order.
+            ' The key starts with its constructor's default order. Wherever a branch flips from
+            ' newSort itself, a click on the column that is already first gets the opposite of
+            ' this default rather than the opposite of the stored order.
             Dim newSort As New GridEXSortKey(e.Column)
 
             ' A failure while working out the order is only logged here, and the handler still
@@ -139,7 +139,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, CustomEntityFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -171,7 +171,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, ActivityFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -203,7 +203,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, ContactFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -231,7 +231,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, CompanyFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -259,7 +259,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, GroupFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -288,7 +288,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, OpportunityFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -316,17 +316,15 @@ Partial Public Class usrViewGeneric
 
                             If HostTableName = ACTTableName.Opportunities Then
                                 If Me.HostApplication.ApplicationState.CurrentOpportunities.SortCriteria IsNot Nothing Then
-                                    ' Every criterion in CurrentOpportunities.SortCriteria is
-                                    ' visited and each one overwrites newSort, so only the
-                                    ' last one counts. For example, [Name Ascending, Date
-                                    ' Descending] gives Ascending, the opposite of the last
-                                    ' criterion's order.
+                                    ' Only the first criterion in CurrentOpportunities.SortCriteria
+                                    ' decides newSort; the loop ends after it.
                                     For Each item As Act.Shared.Collections.SortCriteria In Me.HostApplication.ApplicationState.CurrentOpportunities.SortCriteria
                                         If item.Order = ComponentModel.ListSortDirection.Ascending Then
                                             newSort.SortOrder = SortOrder.Descending
                                         Else
                                             newSort.SortOrder = SortOrder.Ascending
                                         End If
+                                        Exit For
                                     Next
                                 End If
                             Else
@@ -348,7 +346,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, MutableEntityFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -358,11 +356,11 @@ Partial Public Class usrViewGeneric
 
                     Else
 
-                        ' Mutable entities flip from newSort's default outside list view too,
-                        ' unlike contacts, companies and groups.
+                        ' Mutable entities flip from the stored criterion's order outside list
+                        ' view, as contacts, companies and groups do.
                         If Me.EntitySortCriteria IsNot Nothing Then
                             If CType(Me.EntitySortCriteria(0), Act.Shared.Collections.SortCriteria).Property.Name = CType(e.Column.Tag, MutableEntityFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If CType(Me.EntitySortCriteria(0), Act.Shared.Collections.SortCriteria).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -378,7 +376,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, NoteFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending
@@ -406,7 +404,7 @@ Partial Public Class usrViewGeneric
 
                         If Me.ListAloneSortCriteria IsNot Nothing Then
                             If ListAloneSortCriteria(0).Property.Name = CType(e.Column.Tag, HistoryFieldDescriptor).Name Then
-                                If newSort.SortOrder = SortOrder.Ascending Then
+                                If ListAloneSortCriteria(0).Order = ComponentModel.ListSortDirection.Ascending Then
                                     newSort.SortOrder = SortOrder.Descending
                                 Else
                                     newSort.SortOrder = SortOrder.Ascending

@@ -108,13 +108,13 @@ Partial Public Class usrViewGeneric
                                                     ' rest is upper-cased. For example, EntityName
                                                     ' "Project" with alias "Project Name" gives
                                                     ' "[Project NAME] ASC ".
-                                                    If DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias.ToUpper.StartsWith(Me.EntityName.ToUpper & " ") Then
+                                                    If If(DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias, aliasString).ToUpper.StartsWith(Me.EntityName.ToUpper & " ") Then
                                                         ' IIf puts ", " before every term except the first,
                                                         ' and each term ends in " ASC " or " DESC ". Two
                                                         ' criteria therefore read "[A] ASC , [B] DESC ".
-                                                        strString += IIf(strString <> String.Empty, ", ", "") + "[" & EntityName & " " & DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias.ToUpper.Replace(Me.EntityName.ToUpper & " ", "") & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                                                        strString += IIf(strString <> String.Empty, ", ", "") + "[" & EntityName & " " & If(DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias, aliasString).ToUpper.Replace(Me.EntityName.ToUpper & " ", "") & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                                     Else
-                                                        strString += IIf(strString <> String.Empty, ", ", "") + "[" & EntityName & " " & DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                                                        strString += IIf(strString <> String.Empty, ", ", "") + "[" & EntityName & " " & If(DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias, aliasString) & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                                     End If
                                                 Else
                                                     If DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).DisplayName = "Record Manager" Or DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).DisplayName = "Record Creator" Or DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).DisplayName = "Last Edited By" Then
@@ -203,7 +203,7 @@ Partial Public Class usrViewGeneric
                             If column.Visible Then
                                 If column.Tag IsNot Nothing AndAlso TypeOf column.Tag Is MutableEntityFieldDescriptor Then
                                     If Not DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias Is Nothing Then
-                                        strString += IIf(strString <> String.Empty, ", ", "") + "[OPPORTUNITY " & DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
+                                        strString += IIf(strString <> String.Empty, ", ", "") + "[" & EntityName & " " & DirectCast(SortCriteria.Property, MutableEntityFieldDescriptor).Alias & "]" & IIf(SortCriteria.Order = ListSortDirection.Ascending, " ASC ", " DESC ")
                                     End If
                                     Exit For
                                 End If
