@@ -243,7 +243,7 @@ Partial Public Class usrViewGeneric
                     For intCnt As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
                         row = usrGridExGeneric.GridEX.GetRow(intCnt)
                         If row.RowType = RowType.Record Then
-                            arNote(intRecord) = GetContact(row).ID
+                            arNote(intRecord) = GetNote(row).ID
                             intRecord = intRecord + 1
                         End If
                     Next
