@@ -297,28 +297,34 @@ Partial Public Class usrViewGeneric
         Try
 
             Dim image As Bitmap = Nothing
-            ' GetTempFileName creates an empty .tmp file. Only the extension is swapped, e.g.
-            ' tmp1A2B.tmp becomes tmp1A2B.bmp, so the bitmap lands at a new path next to it.
+            ' GetTempFileName creates an empty .tmp file, deleted at once. Only the extension is
+            ' swapped, e.g. tmp1A2B.tmp becomes tmp1A2B.bmp, so the bitmap lands at a new path.
             Dim FileName As String = System.IO.Path.GetTempFileName
+            System.IO.File.Delete(FileName)
             FileName = FileName.Substring(0, FileName.LastIndexOf(".")) & ".bmp"
 
             If Not uiPanelChart.Closed Then
                 If Not usrChartGeneric Is Nothing Then usrChartGeneric.ExportToImage(FileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                image = New Bitmap(FileName)
+                Using bmpFile As New Bitmap(FileName)
+                    image = New Bitmap(bmpFile)
+                End Using
             End If
 
             ' Chart and pivot share one file name. When both panels are open, the pivot image
             ' overwrites the chart image, and it is the pivot that gets printed.
             If Not uiPanelPivot.Closed Then
+                If image IsNot Nothing Then image.Dispose()
                 If Not usrPivotGeneric Is Nothing Then usrPivotGeneric.ExportToImage(FileName)
-                image = New Bitmap(FileName)
+                Using bmpFile As New Bitmap(FileName)
+                    image = New Bitmap(bmpFile)
+                End Using
             End If
 
             ' image stays Nothing when both panels are closed.
             GridExFunctions.PrintPreview(HostApplication, usrGridExGeneric.GridEX, PreferencesEntity, CurrentDatabaseName, image)
 
-            ' A Bitmap built from a file keeps that file locked until it is disposed, hence the
-            ' in-use check before deleting.
+            ' The preview keeps the in-memory copy; the bitmap read from the file was disposed
+            ' at once, so the file is free to delete.
             If Not Computer.FileInUse(FileName) Then System.IO.File.Delete(FileName)
 
         Catch ex As Exception

@@ -376,6 +376,7 @@ Partial Public Class usrViewGeneric
 			Dim img As Bitmap = Nothing
 
        Dim imgPath As String = IO.Path.GetTempFileName()
+       IO.File.Delete(imgPath)
        ' The temp file's extension is swapped for ".bmp", so "tmpAB12.tmp" becomes "tmpAB12.bmp"
        ' in the same folder.
        imgPath = imgPath.Substring(0, imgPath.LastIndexOf(".")) + ".bmp"

@@ -159,6 +159,7 @@ Partial Public Class usrViewGeneric
         Try
             Dim img As Bitmap = Nothing
             Dim filename As String = System.IO.Path.GetTempFileName()
+            File.Delete(filename)
             ' The chart and pivot exports write a bitmap, so the temp name keeps its base and
             ' takes a .bmp extension. For example, tmp1A2B.tmp becomes tmp1A2B.bmp.
             filename = filename.Substring(0, filename.LastIndexOf(".")) & ".bmp"
@@ -167,7 +168,9 @@ Partial Public Class usrViewGeneric
                 If Me.usrChartGeneric IsNot Nothing Then
                     Me.usrChartGeneric.ExportToImage(filename, Imaging.ImageFormat.Bmp)
                 End If
-                img = New Bitmap(filename)
+                Using bmpFile As New Bitmap(filename)
+                    img = New Bitmap(bmpFile)
+                End Using
             End If
 
             ' When both panels are open, the pivot export overwrites the same file and replaces
@@ -176,11 +179,13 @@ Partial Public Class usrViewGeneric
                 If Me.usrPivotGeneric IsNot Nothing Then
                     Me.usrPivotGeneric.ExportToImage(filename)
                 End If
-                img = New Bitmap(filename)
+                Using bmpFile As New Bitmap(filename)
+                    img = New Bitmap(bmpFile)
+                End Using
             End If
 
-            ' A Bitmap loaded from a file keeps that file locked until it is disposed, which is
-            ' why the delete below depends on the file not being in use.
+            ' The preview keeps the in-memory copy; the bitmap read from the file was disposed at
+            ' once, so the file is free to delete.
             GridExFunctions.PrintPreview(Me.HostApplication, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity, Me.CurrentDatabaseName, img)
 
             'Delete Temp File if is possible
