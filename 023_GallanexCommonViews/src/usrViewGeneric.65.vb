@@ -75,7 +75,7 @@ Partial Public Class usrViewGeneric
                         Case bbCut.Name
                             If Not usrGridExGeneric.GridEX.EditTextBox Is Nothing Then
                                 Clipboard.SetDataObject(usrGridExGeneric.GridEX.EditTextBox.SelectedText)
-                                usrGridExGeneric.GridEX.EditTextBox.Text = String.Empty
+                                usrGridExGeneric.GridEX.EditTextBox.SelectedText = String.Empty
                             End If
                         Case bbCopy.Name
                             If Not usrGridExGeneric.GridEX.EditTextBox Is Nothing Then
