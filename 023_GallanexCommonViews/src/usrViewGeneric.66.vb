@@ -131,6 +131,7 @@ Partial Public Class usrViewGeneric
 
             ' AllowDelete is read before Delete and written back afterwards.
             Dim allowDelete As InheritableBoolean = usrGridExGeneric.GridEX.AllowDelete
+            usrGridExGeneric.GridEX.AllowDelete = InheritableBoolean.True
             RemoveGridEXHandlers()
 
             usrGridExGeneric.GridEX.Delete()     ' deletes the selected rows.
@@ -382,6 +383,8 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             LogError.Write(ex, "usrChartGeneric.EventChartSeriesPointSelected")
+            RemoveHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
+            AddHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
         End Try
     End Sub
 
@@ -650,6 +653,7 @@ Partial Public Class usrViewGeneric
 
         Dim frm As New frmFilterManage(usrGridExGeneric.GridEX)
         frm.ShowDialog()
+        frm.Dispose()
         ' Preferences are saved after the dialog closes, whichever way it was closed.
         SavePreferences()
     End Sub
@@ -657,6 +661,7 @@ Partial Public Class usrViewGeneric
     Private Sub FilterManager()
         Dim frm As New frmFilterManage(usrGridExGeneric.GridEX)
         frm.ShowDialog()
+        frm.Dispose()
         SavePreferences()
 
     End Sub

@@ -80,6 +80,8 @@ Partial Public Class usrViewGeneric
             AddHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
         Catch ex As Exception
             LogError.Write(ex, "usrChartGeneric.EventChartSeriesPointSelected")
+            RemoveHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
+            AddHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
         End Try
     End Sub
 
@@ -246,12 +248,14 @@ Partial Public Class usrViewGeneric
     Private Sub FilterList()
         Dim f = New Gallanex.Common.GridEx.frmFilterManage(usrGridExGeneric.GridEX)
         f.ShowDialog()
+        f.Dispose()
         ' Preferences are saved after the dialog closes, whatever result it returns.
         SavePreferences()
     End Sub
     Private Sub FilterManager()
         Dim f = New Gallanex.Common.GridEx.frmFilterManage(usrGridExGeneric.GridEX)
         f.ShowDialog()
+        f.Dispose()
         SavePreferences()
     End Sub
     Private Sub FilterSave()
