@@ -247,7 +247,7 @@ Partial Public Class usrViewGeneric
 
                             ' This returns at most 100 distinct non-null values, sorted by the
                             ' outer ORDER BY.
-                            sqlX = "SELECT TOP 100 [" & safeColumn & "] FROM (SELECT DISTINCT [" & safeColumn & "] FROM [" & safeTable & "] WHERE ([" & safeColumn & "] IS NOT NULL )" & " ORDER BY [" & safeColumn & "]) derivedtbl_1 " & " ORDER BY [" & safeColumn & "]"
+                            sqlX = "SELECT TOP 100 [" & safeColumn & "] FROM (SELECT DISTINCT TOP 100 [" & safeColumn & "] FROM [" & safeTable & "] WHERE ([" & safeColumn & "] IS NOT NULL )" & " ORDER BY [" & safeColumn & "]) derivedtbl_1 " & " ORDER BY [" & safeColumn & "]"
                             Dim dataSetx As DataSet = Gallanex.Common.Data.SQL.getSQLDataSet(Me.HostFramework, Me.EntityDataMode, sqlX)
                             For Each row As DataRow In dataSetx.Tables(0).Rows
                                 ' Empty strings are skipped. The item value keeps the raw database

@@ -361,7 +361,7 @@ Partial Public Class usrViewGeneric
                         ' The query returns up to 1000 distinct non-null values in sorted order.
                         ' Any "]" in a name is doubled so it stays inside its bracketed
                         ' identifier.
-                        sDataQuery = "SELECT TOP 1000 [" & fName.Replace("]", "]]") & "] FROM (SELECT DISTINCT [" & fName.Replace("]", "]]") & "] FROM [" & tName.Replace("]", "]]") & "] WHERE ([" & fName.Replace("]", "]]") & "] IS NOT NULL ) ORDER BY [" & fName.Replace("]", "]]") & "]) derivedtbl_1 "
+                        sDataQuery = "SELECT TOP 1000 [" & fName.Replace("]", "]]") & "] FROM (SELECT DISTINCT TOP 1000 [" & fName.Replace("]", "]]") & "] FROM [" & tName.Replace("]", "]]") & "] WHERE ([" & fName.Replace("]", "]]") & "] IS NOT NULL ) ORDER BY [" & fName.Replace("]", "]]") & "]) derivedtbl_1 "
                         Dim data As DataSet = Gallanex.Common.Data.SQL.getSQLDataSet(Me.HostFramework, Me.EntityDataMode, sDataQuery)
                         For Each r As DataRow In data.Tables(0).Rows
                             ' Values whose text is empty are skipped, so the list never offers a
