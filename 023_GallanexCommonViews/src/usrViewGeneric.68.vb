@@ -32,7 +32,7 @@ Partial Public Class usrViewGeneric
                             OrElse TypeData = FieldDataType.MultiLookup OrElse TypeData = FieldDataType.Enumerator _
                             OrElse TypeData = FieldDataType.Iteration
 
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
 
                             bLookup = TypeData = FieldDataType.Date OrElse TypeData = FieldDataType.DateTime _
@@ -40,10 +40,10 @@ Partial Public Class usrViewGeneric
                                 OrElse TypeData = FieldDataType.Money
 
 
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
                             bLookup = TypeData = FieldDataType.Boolean
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
                             c.DefaultFilterRowComparison = Janus.Windows.GridEX.FilterConditionOperator.Contains
                             c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.Contains
@@ -153,7 +153,7 @@ Partial Public Class usrViewGeneric
             UpdateNavigationBar()
             RefreshLookupIndicator()
         Catch ex As Exception
-
+            LogError.Write(ex, "GridEXSubEntity_FilterConditionChanged")
         End Try
     End Sub
     Private Sub GridEXSubEntity_FilterApplied(sender As Object, e As EventArgs)

@@ -676,7 +676,7 @@ Partial Public Class usrViewGeneric
                             OrElse TypeData = FieldDataType.MultiLookup OrElse TypeData = FieldDataType.Enumerator _
                             OrElse TypeData = FieldDataType.Iteration
 
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
 
                             bLookup = TypeData = FieldDataType.Date OrElse TypeData = FieldDataType.DateTime _
@@ -684,10 +684,10 @@ Partial Public Class usrViewGeneric
                                 OrElse TypeData = FieldDataType.Money
 
 
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
                             bLookup = TypeData = FieldDataType.Boolean
-                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Exit Try
+                            If bLookup Then c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.None : Continue For
 
                             c.DefaultFilterRowComparison = Janus.Windows.GridEX.FilterConditionOperator.Contains
                             c.FilterRowComparison = Janus.Windows.GridEX.ConditionOperator.Contains
