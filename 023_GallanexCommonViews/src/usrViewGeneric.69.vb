@@ -40,7 +40,7 @@ Partial Public Class usrViewGeneric
                 ' preference.
                 If VirtualMode Then
                     For Each col As Janus.Windows.GridEX.GridEXColumn In usrGridExGeneric.GridEX.RootTable.Columns
-                        sfrm.GetSortKeys(0).Column.SortIndicator = CType(1, Janus.Windows.GridEX.SortIndicator)
+                        col.SortIndicator = CType(1, Janus.Windows.GridEX.SortIndicator)
                     Next
                     EntitySortCriteria = GetSortCriteriaFromGridEx(sfrm.GetSortKeys)
                 Else
@@ -68,6 +68,7 @@ Partial Public Class usrViewGeneric
         Catch exp As Exception
             LogError.Write(exp, "OpenSort")
         End Try
+        AddHostAppplicationHandlers()
     End Sub
 
 #End Region
@@ -366,10 +367,13 @@ Partial Public Class usrViewGeneric
                                 ' FileMode.Open throws if the query file does not exist. The
                                 ' inner catch logs it.
                                 fqm = New IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & sQuery & sExtension, IO.FileMode.Open)
-                                query = HostFramework.Lookups.LoadLookupCriteria(fqm)
-                                ' The stream is closed once the criteria are loaded, before
-                                ' the query is shown.
-                                fqm.Close()
+                                Try
+                                    query = HostFramework.Lookups.LoadLookupCriteria(fqm)
+                                Finally
+                                    ' The stream is closed after loading the criteria, even when
+                                    ' loading fails, before the query is shown.
+                                    fqm.Close()
+                                End Try
                                 HostApplication.UILookupManager.ShowAdvancedQuery(query)
                         End Select
 

@@ -180,6 +180,7 @@ Partial Public Class usrViewGeneric
         Catch e As Exception
             LogError.Write(e, "OpenSort")
         End Try
+        AddHostAppplicationHandlers()
 
     End Sub
     Friend Sub OpenGroupBy()
