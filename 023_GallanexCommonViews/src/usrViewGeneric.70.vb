@@ -203,17 +203,25 @@ Partial Public Class usrViewGeneric
                 End If
             End If
 
-            ' Pairs with the suspend calls made at the start of the method, and runs on every path
-            ' that does not throw.
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
-
         Catch ex As Act.Framework.PermissionDeniedException
             ' Permission errors are shown to the user. All other errors are only logged, with the
             ' method name as context.
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToContacts")
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
+                oProgressBar.Close()
+            End If
+            If oCursor IsNot Nothing Then
+                System.Windows.Forms.Cursor.Current = oCursor
+            End If
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
+            ' Pairs with the suspend calls made at the start of the method, and runs on every path.
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
     End Sub
 
@@ -318,12 +326,24 @@ Partial Public Class usrViewGeneric
                 End If
             End If
 
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         Catch ex As Act.Framework.PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToCompanies")
+            MessageBox.Show("Not all selected rows could be updated. " & ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Me.RefreshList()
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
+                oProgressBar.Close()
+            End If
+            If oCursor IsNot Nothing Then
+                System.Windows.Forms.Cursor.Current = oCursor
+            End If
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
 
     End Sub
@@ -424,13 +444,22 @@ Partial Public Class usrViewGeneric
                 End If
             End If
 
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
-
         Catch ex As Act.Framework.PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToGroups")
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
+                oProgressBar.Close()
+            End If
+            If oCursor IsNot Nothing Then
+                System.Windows.Forms.Cursor.Current = oCursor
+            End If
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
 
     End Sub
@@ -527,12 +556,22 @@ Partial Public Class usrViewGeneric
                 End If
             End If
 
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         Catch ex As Act.Framework.PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToOpportunities")
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
+                oProgressBar.Close()
+            End If
+            If oCursor IsNot Nothing Then
+                System.Windows.Forms.Cursor.Current = oCursor
+            End If
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
 
     End Sub
@@ -554,79 +593,86 @@ Partial Public Class usrViewGeneric
             Else
                 ' The last parent entity name saved in preferences is passed in, so the dialog can
                 ' start from the previous choice.
-                Dim frm As New Gallanex.Common.Classes.frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"), ApplicationMode)
-                If frm.ShowDialog(HostApplication) = DialogResult.OK Then
-                    ' An empty parent name is treated as no choice, and no row is changed.
-                    If frm.GetSelectedParentEntityName = String.Empty Then
-                        MessageBox.Show("You must select at least one.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Else
-                        ' Saved before the loop, so the choice is remembered even if a row update
-                        ' later fails.
-                        Preferences.SetValue("AttachToParent.Entityname", frm.GetSelectedParentEntityName.ToString)
-                        'Enter a loop with a progress bar
-                        Dim oCursor As Cursor
+                Using frm As New Gallanex.Common.Classes.frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"), ApplicationMode)
+                    If frm.ShowDialog(HostApplication) = DialogResult.OK Then
+                        ' An empty parent name is treated as no choice, and no row is changed.
+                        If frm.GetSelectedParentEntityName = String.Empty Then
+                            MessageBox.Show("You must select at least one.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            ' Saved before the loop, so the choice is remembered even if a row update
+                            ' later fails.
+                            Preferences.SetValue("AttachToParent.Entityname", frm.GetSelectedParentEntityName.ToString)
+                            'Enter a loop with a progress bar
+                            Dim oCursor As Cursor
 
-                        If Me.usrGridExGeneric.GridEX.SelectedItems.Count > 5 Then
-                            oProgressBar = New Gallanex.Common.Utilities.frmProgressBar
-                            oProgressBar.Text = "Impact Suite: Attaching"
-                            oProgressBar.Visible = True
-                            oProgressBar.ProgressBar1.Value = 0
-                            oProgressBar.ProgressBar1.Maximum = Me.usrGridExGeneric.GridEX.SelectedItems.Count
-                            oProgressBar.Show()
-                            oProgressBar.Refresh()
-                        End If
-
-                        oCursor = System.Windows.Forms.Cursor.Current
-                        System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                        For Each oGridExSelectedItem As GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
-                            If oGridExSelectedItem.RowType = RowType.Record Then
-                                If Not oProgressBar Is Nothing Then
-                                    If oProgressBar.Visible Then
-                                        oProgressBar.ProgressBar1.PerformStep()
-                                    End If
-                                End If
-                                Dim oCustomSubEntity As CustomSubEntityGallanex
-                                oCustomSubEntity = GetCustomSubEntity(oGridExSelectedItem.GetRow)
-                                If oGridExSelectedItem.RowType = RowType.Record Then
-                                    ' The field is found by alias through EntityManager. If the
-                                    ' entity has no field with this alias, the ID is not written,
-                                    ' but the row is still updated.
-                                    Dim oFieldDescriptor As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", Me.EntityManager)
-                                    If oFieldDescriptor IsNot Nothing Then
-                                        ' The parent ID is stored in its string form.
-                                        oFieldDescriptor.SetValue(oCustomSubEntity, frm.GetSelectedParentEntityID.ToString)
-                                    End If
-
-                                    ' Looked up the same way as the ID field, so either value can
-                                    ' be written without the other.
-                                    Dim oFieldDescriptor2 As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", Me.EntityManager)
-                                    If oFieldDescriptor2 IsNot Nothing Then
-                                        oFieldDescriptor2.SetValue(oCustomSubEntity, frm.GetSelectedParentEntityName.ToString)
-                                    End If
-
-                                    ' Saved per row, so rows already processed keep their new
-                                    ' parent if a later row fails.
-                                    oCustomSubEntity.Update()
-                                End If
+                            If Me.usrGridExGeneric.GridEX.SelectedItems.Count > 5 Then
+                                oProgressBar = New Gallanex.Common.Utilities.frmProgressBar
+                                oProgressBar.Text = "Impact Suite: Attaching"
+                                oProgressBar.Visible = True
+                                oProgressBar.ProgressBar1.Value = 0
+                                oProgressBar.ProgressBar1.Maximum = Me.usrGridExGeneric.GridEX.SelectedItems.Count
+                                oProgressBar.Show()
+                                oProgressBar.Refresh()
                             End If
-                        Next
-                        If Not oProgressBar Is Nothing Then
-                            oProgressBar.Close()
-                        End If
-                        System.Windows.Forms.Cursor.Current = oCursor
-                        Me.RefreshList()
-                    End If
-                End If
-            End If
 
-            ' Pairs with the suspend calls made at the start of the method.
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
+                            oCursor = System.Windows.Forms.Cursor.Current
+                            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+                            For Each oGridExSelectedItem As GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
+                                If oGridExSelectedItem.RowType = RowType.Record Then
+                                    If Not oProgressBar Is Nothing Then
+                                        If oProgressBar.Visible Then
+                                            oProgressBar.ProgressBar1.PerformStep()
+                                        End If
+                                    End If
+                                    Dim oCustomSubEntity As CustomSubEntityGallanex
+                                    oCustomSubEntity = GetCustomSubEntity(oGridExSelectedItem.GetRow)
+                                    If oGridExSelectedItem.RowType = RowType.Record Then
+                                        ' The field is found by alias through EntityManager. If the
+                                        ' entity has no field with this alias, the ID is not written,
+                                        ' but the row is still updated.
+                                        Dim oFieldDescriptor As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", Me.EntityManager)
+                                        If oFieldDescriptor IsNot Nothing Then
+                                            ' The parent ID is stored in its string form.
+                                            oFieldDescriptor.SetValue(oCustomSubEntity, frm.GetSelectedParentEntityID.ToString)
+                                        End If
+
+                                        ' Looked up the same way as the ID field, so either value can
+                                        ' be written without the other.
+                                        Dim oFieldDescriptor2 As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", Me.EntityManager)
+                                        If oFieldDescriptor2 IsNot Nothing Then
+                                            oFieldDescriptor2.SetValue(oCustomSubEntity, frm.GetSelectedParentEntityName.ToString)
+                                        End If
+
+                                        ' Saved per row, so rows already processed keep their new
+                                        ' parent if a later row fails.
+                                        oCustomSubEntity.Update()
+                                    End If
+                                End If
+                            Next
+                            If Not oProgressBar Is Nothing Then
+                                oProgressBar.Close()
+                            End If
+                            System.Windows.Forms.Cursor.Current = oCursor
+                            Me.RefreshList()
+                        End If
+                    End If
+                End Using
+            End If
 
         Catch ex As Act.Framework.PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToParent")
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
+                oProgressBar.Close()
+            End If
+            If System.Windows.Forms.Cursor.Current Is Cursors.WaitCursor Then
+                System.Windows.Forms.Cursor.Current = Cursors.Default
+            End If
+            ' Pairs with the suspend calls made at the start of the method.
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
 
 

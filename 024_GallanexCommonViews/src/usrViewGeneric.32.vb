@@ -257,6 +257,7 @@ Partial Public Class usrViewGeneric
 
 #Region "Selector Handlers - Attach Contacts to Entity"
     Private Sub AttachToContacts()
+        Dim pickerDialog As ContactPickerDialog = Nothing
         Try
             ' At least one row must be selected before the picker is shown.
             If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -270,7 +271,7 @@ Partial Public Class usrViewGeneric
             ' Picker contacts are sorted by last name, then first name, both ascending.
             Dim sortOrder() As Act.Shared.Collections.SortCriteria = {New Act.Shared.Collections.SortCriteria(lastNameDesc, System.ComponentModel.ListSortDirection.Ascending), New Act.Shared.Collections.SortCriteria(firstNameDesc, System.ComponentModel.ListSortDirection.Ascending)}
 
-            Dim pickerDialog As New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortOrder), parentContacts)
+            pickerDialog = New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortOrder), parentContacts)
             pickerDialog.SelectedContactRequired = True
             pickerDialog.Text = "Select " & Preferences.GetValue("ACT.Entity.Contact.Text")
 
@@ -345,6 +346,9 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(pde.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
+        Finally
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If pickerDialog IsNot Nothing Then pickerDialog.Dispose()
         End Try
 
     End Sub

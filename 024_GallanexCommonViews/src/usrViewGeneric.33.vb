@@ -43,6 +43,7 @@ Partial Public Class usrViewGeneric
 	''' other error is only logged.
 	''' </summary>
 	Private Sub AttachToCompanies()
+		Dim Selector As frmSelectGroupCompany = Nothing
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -52,7 +53,7 @@ Partial Public Class usrViewGeneric
 
 			Dim Selected_Companies As CompanyList = Nothing
 
-			Dim Selector As New frmSelectGroupCompany(HostFramework, Me.EntityName)
+			Selector = New frmSelectGroupCompany(HostFramework, Me.EntityName)
 			Selector.SelectedCompanies = Selected_Companies
 			Selector.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
 			' The selector has no replace/append option of its own, so this combo is added to its
@@ -131,6 +132,11 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "AttachToCompanies")
+			MessageBox.Show("Not all selected rows could be updated. " & ex.Message, "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+			Me.RefreshList()
+		Finally
+			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 
 	End Sub
@@ -140,6 +146,7 @@ Partial Public Class usrViewGeneric
 	''' AddGroupToEntity appends one group at a time.
 	''' </summary>
 	Private Sub AttachToGroups()
+		Dim Selector As frmSelectGroupCompany = Nothing
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -149,7 +156,7 @@ Partial Public Class usrViewGeneric
 
 			Dim Selected_Groups As GroupList = Nothing
 
-			Dim Selector As New frmSelectGroupCompany(HostFramework, Me.EntityName)
+			Selector = New frmSelectGroupCompany(HostFramework, Me.EntityName)
 			Selector.SelectedGroups = Selected_Groups
 			Selector.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 			Dim cmbAttachMode As New ComboBox
@@ -214,6 +221,9 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "AttachToGroups")
+		Finally
+			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 
 	End Sub
@@ -223,6 +233,7 @@ Partial Public Class usrViewGeneric
 	''' record picked in the dialog.
 	''' </summary>
 	Private Sub AttachToParent()
+		Dim Selector As frmSelectEntityAndSubItem = Nothing
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -232,7 +243,7 @@ Partial Public Class usrViewGeneric
 
 			' The parent entity name used last time is stored in preferences and passed to the
 			' dialog as its starting choice.
-			Dim Selector As New frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"))
+			Selector = New frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"))
 			If Selector.ShowDialog() = Windows.Forms.DialogResult.OK Then
 				If Selector.GetSelectedParentEntityName = String.Empty Then
 					MessageBox.Show("You must select at least one.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -294,6 +305,9 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "AttachToParent")
+		Finally
+			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 
 	End Sub

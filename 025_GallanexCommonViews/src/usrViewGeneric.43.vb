@@ -530,6 +530,7 @@ Partial Public Class usrViewGeneric
     End Sub
     Private Sub AttachToContacts()
         '-----------------------------------------------------------------------------------------------------------------------------
+        Dim dlgPicker As ContactPickerDialog = Nothing
         Try
 
             If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -542,7 +543,7 @@ Partial Public Class usrViewGeneric
                 ' The picker lists every contact, sorted by last name and then first name.
                 Dim araSort As SortCriteria() = New SortCriteria() {New SortCriteria(cfdLastName, ListSortDirection.Ascending), New SortCriteria(cfdFirstName, ListSortDirection.Ascending)}
 
-                Dim dlgPicker As New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(araSort), oSelectedList)
+                dlgPicker = New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(araSort), oSelectedList)
                 dlgPicker.SelectedContactRequired = True
 
                 ' With the switch on, fixed wording is used. Otherwise the host's label for the
@@ -647,6 +648,9 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
+        Finally
+            If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If dlgPicker IsNot Nothing Then dlgPicker.Dispose()
         End Try
 
     End Sub

@@ -17,6 +17,7 @@ Partial Public Class usrViewGeneric
 #Region "Attach To Company/Group/Parent"
 
     Private Sub AttachToCompanies()
+        Dim f As frmSelectGroupCompany = Nothing
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -26,7 +27,7 @@ Partial Public Class usrViewGeneric
             ' The dialog is given Nothing, so it starts with no companies preselected.
             Dim oSelectedCompanyList As CompanyList = Nothing
 
-            Dim f As New frmSelectGroupCompany(HostFramework, Me.EntityName)
+            f = New frmSelectGroupCompany(HostFramework, Me.EntityName)
             f.SelectedCompanies = oSelectedCompanyList
             f.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
 
@@ -91,7 +92,7 @@ Partial Public Class usrViewGeneric
 
                             ' Each row is saved on its own. An exception on a later row leaves
                             ' earlier rows already updated, and control jumps to the catch,
-                            ' skipping the bar close, cursor restore and refresh.
+                            ' which tells the user and refreshes the list.
                             oCustomSubEntity.Update()
                         End If
                     End If
@@ -111,10 +112,16 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ePermission.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToCompanies")
+            MessageBox.Show("Not all selected rows could be updated. " & ex.Message, "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            RefreshList()
+        Finally
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
     Private Sub AttachToGroups()
+        Dim f As frmSelectGroupCompany = Nothing
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -123,7 +130,7 @@ Partial Public Class usrViewGeneric
 
             Dim oSelectedGroupList As GroupList = Nothing
 
-            Dim f As New frmSelectGroupCompany(HostFramework, Me.EntityName)
+            f = New frmSelectGroupCompany(HostFramework, Me.EntityName)
             f.SelectedGroups = oSelectedGroupList
             f.SelectedEntityType = frmSelectGroupCompany.EntityType.Groups
 
@@ -191,17 +198,21 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ePermission.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToGroups")
+        Finally
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
     Private Sub AttachToParent()
+        Dim f As frmSelectEntityAndSubItem = Nothing
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            Dim f As New frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"))
+            f = New frmSelectEntityAndSubItem(HostApplication, HostFramework, Preferences, Preferences.GetValue("AttachToParent.Entityname"))
             If f.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK Then
                 ' An empty parent name is treated as no selection, and no row is changed.
                 If f.GetSelectedParentEntityName = String.Empty Then
@@ -266,6 +277,9 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ePermission.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToParent")
+        Finally
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
