@@ -42,8 +42,8 @@ Partial Public Class usrViewGeneric
         Dim vaActivity As Act.Framework.Activities.Activity
 
         Try
-            ' Layout and ancillary field events are suspended for the whole command and resumed at
-            ' the end of the Try block.
+            ' Layout and ancillary field events are suspended for the whole command and resumed in
+            ' the Finally block.
             HostApplication.SuspendLayout()
             HostFramework.Contacts.SuspendAncillaryFieldEvents()
             If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -64,11 +64,12 @@ Partial Public Class usrViewGeneric
                     End If
                 End If
             End If
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToActivityProject")
+        Finally
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
     End Sub
 
@@ -110,38 +111,41 @@ Partial Public Class usrViewGeneric
                         vpCursorCurrent = Cursor.Current
                         Cursor.Current = Cursors.WaitCursor
 
-                        For Each vrItem As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
-                            ' Only Record rows map to activities; other row types in the selection
-                            ' are skipped and do not step the progress bar.
-                            If vrItem.RowType = Janus.Windows.GridEX.RowType.Record Then
-                                If Not Me.oProgressBar Is Nothing Then
-                                    If Me.oProgressBar.Visible Then Me.oProgressBar.ProgressBar1.PerformStep()
-                                End If
+                        Try
+                            For Each vrItem As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
+                                ' Only Record rows map to activities; other row types in the selection
+                                ' are skipped and do not step the progress bar.
+                                If vrItem.RowType = Janus.Windows.GridEX.RowType.Record Then
+                                    If Not Me.oProgressBar Is Nothing Then
+                                        If Me.oProgressBar.Visible Then Me.oProgressBar.ProgressBar1.PerformStep()
+                                    End If
 
-                                vaActivity = Nothing
-                                vaActivity = Me.GetActivity(vrItem.GetRow)
-                                ' Rows for which GetActivity gives Nothing are skipped and never
-                                ' reach DeleteRelationRow.
-                                If Not vaActivity Is Nothing Then
-                                    Gallanex.Common.Classes.CustomSubEntityRelations.DeleteRelationRow(HostFramework, EntityDataMode.WriteMode, vaActivity)
+                                    vaActivity = Nothing
+                                    vaActivity = Me.GetActivity(vrItem.GetRow)
+                                    ' Rows for which GetActivity gives Nothing are skipped and never
+                                    ' reach DeleteRelationRow.
+                                    If Not vaActivity Is Nothing Then
+                                        Gallanex.Common.Classes.CustomSubEntityRelations.DeleteRelationRow(HostFramework, EntityDataMode.WriteMode, vaActivity)
+                                    End If
                                 End If
+                            Next
+                        Finally
+                            If Not Me.oProgressBar Is Nothing Then
+                                Me.oProgressBar.Close()
                             End If
-                        Next
-
-                        If Not Me.oProgressBar Is Nothing Then
-                            Me.oProgressBar.Close()
-                        End If
+                            Cursor.Current = vpCursorCurrent
+                        End Try
 
                         RefreshList()
-                        Cursor.Current = vpCursorCurrent
                     End If
                 End If
             End If
-            HostApplication.ResumeLayout()
-            HostFramework.Contacts.ResumeAncillaryFieldEvents()
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToProjectUnattach")
+        Finally
+            HostApplication.ResumeLayout()
+            HostFramework.Contacts.ResumeAncillaryFieldEvents()
         End Try
     End Sub
 
@@ -262,6 +266,11 @@ Partial Public Class usrViewGeneric
                     End If
 
                 Catch ex As Exception
+                    LogError.Write(ex, "FieldReplace")
+                    If Not Me.oProgressBar Is Nothing Then
+                        Me.oProgressBar.Close()
+                    End If
+                    Cursor.Current = vpCursor
                 End Try
 
                 ' DoEvents runs while the handlers are still detached, so window messages queued
@@ -282,6 +291,8 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "MarkSelectedOther")
+        Finally
+            If Not pvForm Is Nothing Then pvForm.Dispose()
         End Try
 
     End Sub
@@ -383,6 +394,8 @@ Partial Public Class usrViewGeneric
                             End If
                         End If
                     Catch ex As Exception
+                        LogError.Write(ex, "FieldSwap")
+                        MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     End Try
 
                     If Not Me.oProgressBar Is Nothing Then
@@ -410,6 +423,8 @@ Partial Public Class usrViewGeneric
             ' Unlike FieldReplace, FieldSwap shows other exceptions to the user instead of logging
             ' them.
             MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+        Finally
+            If Not pvForm Is Nothing Then pvForm.Dispose()
         End Try
     End Sub
 

@@ -321,8 +321,9 @@ Partial Public Class usrViewGeneric
 	''' the grid.
 	''' </summary>
 	Private Sub FieldReplace()
+		Dim frmReplace As frmReplace = Nothing
 		Try
-			Dim frmReplace As New frmReplace(HostFramework, EntityManager)
+			frmReplace = New frmReplace(HostFramework, EntityManager)
 			If frmReplace.ShowDialog = Windows.Forms.DialogResult.OK Then
 				If Not frmReplace.FieldDescriptor Is Nothing Then
 					Dim originalCursor As Cursor = Cursor.Current
@@ -406,6 +407,9 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "MarkSelectedOther")
+		Finally
+			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			If frmReplace IsNot Nothing Then frmReplace.Dispose()
 		End Try
 	End Sub
 

@@ -43,9 +43,10 @@ Partial Public Class usrViewGeneric
   ''' Swaps the values of two chosen fields on each affected record and saves every record.
   ''' </summary>
   Private Sub FieldSwap()
+    Dim oField As frmSwap = Nothing
     Try
       ' show the field swap window
-      Dim oField As frmSwap = New frmSwap(Me.EntityManager)
+      oField = New frmSwap(Me.EntityManager)
       If oField.ShowDialog() = DialogResult.OK Then
         ' Both fields must be chosen. If either is missing, the OK result is ignored without a
         ' message.
@@ -156,6 +157,9 @@ Partial Public Class usrViewGeneric
        MessageBoxButtons.OK, _
        MessageBoxIcon.Exclamation, _
        MessageBoxDefaultButton.Button1)
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If oField IsNot Nothing Then oField.Dispose()
     End Try
 
   End Sub

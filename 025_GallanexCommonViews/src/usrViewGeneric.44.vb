@@ -383,6 +383,8 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToProjectUnattach")
+        Finally
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
         End Try
     End Sub
 

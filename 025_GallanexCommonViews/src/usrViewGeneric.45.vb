@@ -172,6 +172,9 @@ Partial Public Class usrViewGeneric
       ' shown.
       LogError.Write(ex, "MarkSelectedOther")
 
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If f IsNot Nothing Then f.Dispose()
     End Try
 
   End Sub
@@ -298,6 +301,9 @@ Partial Public Class usrViewGeneric
                       MessageBoxIcon.Exclamation, _
                       MessageBoxDefaultButton.Button1)
 
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If f IsNot Nothing Then f.Dispose()
     End Try
 
   End Sub
