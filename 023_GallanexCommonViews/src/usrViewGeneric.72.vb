@@ -135,8 +135,10 @@ Partial Public Class usrViewGeneric
                                         If CurrentRow.RowType = RowType.Record Then
                                             Dim It As Classes.CustomSubEntityGallanex = GetCustomSubEntity(CurrentRow)
 
-                                            frmCopy.FieldDescriptorInto.SetValue(It, frmCopy.FieldDescriptorFrom.GetValue(It))
-                                            It.Update()
+                                            If Not It Is Nothing Then
+                                                frmCopy.FieldDescriptorInto.SetValue(It, frmCopy.FieldDescriptorFrom.GetValue(It))
+                                                It.Update()
+                                            End If
                                         End If
                                     End If
                                 Next
@@ -146,7 +148,7 @@ Partial Public Class usrViewGeneric
                         End If
 
                     Catch Exp As Exception
-
+                        MessageBox.Show(Exp.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                     End Try
 
                     If Not oProgressBar Is Nothing Then
@@ -222,10 +224,9 @@ Partial Public Class usrViewGeneric
                     RemoveHostAppplicationHandlers()
                     RemoveGridEXHandlers()
 
-                    ' Count is taken before the loop from all selected items, so the message
-                    ' reports selected rows, including any non-record rows, not updates that
-                    ' succeeded.
-                    Dim Count As Integer = Me.usrGridExGeneric.GridEX.SelectedItems.Count
+                    ' Count is raised for each record row that is processed, so the message
+                    ' reports updates that succeeded.
+                    Dim Count As Integer = 0
                     Dim It As Classes.CustomSubEntityGallanex = Nothing
                     Dim Opp As Opportunity = Nothing
                     Dim lIter As Integer = 0
@@ -270,6 +271,7 @@ Partial Public Class usrViewGeneric
                                     ' records. With 3 users chosen and 7 record rows, the managers
                                     ' go A, B, C, A, B, C, A. The index only moves on record rows,
                                     ' so group rows do not skip a user.
+                                    Count += 1
                                     lIter += 1
                                     If lIter > frmUsers.lstUsers.SelectedItems.Count - 1 Then
                                         lIter = 0
@@ -278,6 +280,7 @@ Partial Public Class usrViewGeneric
                             End If
                         Next
                     Catch Exp As Exception
+                        MessageBox.Show(Exp.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                     End Try
 
                     If Not oProgressBar Is Nothing Then
@@ -294,6 +297,10 @@ Partial Public Class usrViewGeneric
 
                     MessageBox.Show(Count.ToString & " record updated.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+                Else
+                    If Not oProgressBar Is Nothing Then
+                        oProgressBar.Close()
+                    End If
                 End If
             End If
 
@@ -334,7 +341,7 @@ Partial Public Class usrViewGeneric
 
                 Cursor.Current = Cursors.WaitCursor
 
-                Dim Count As Integer = Me.usrGridExGeneric.GridEX.SelectedItems.Count
+                Dim Count As Integer = 0
 
                 RemoveHostAppplicationHandlers()
                 RemoveGridEXHandlers()
@@ -356,15 +363,18 @@ Partial Public Class usrViewGeneric
                                 ' alias, the record is still updated, just without a change.
                                 Dim FieldDescriptor As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Completed", EntityManager)
 
-                                If Not FieldDescriptor Is Nothing Then
-                                    FieldDescriptor.SetValue(It, True)
+                                If Not It Is Nothing Then
+                                    If Not FieldDescriptor Is Nothing Then
+                                        FieldDescriptor.SetValue(It, True)
+                                    End If
+                                    It.Update()
+                                    Count += 1
                                 End If
-                                It.Update()
                             End If
                         End If
                     Next
                 Catch Exp As Exception
-
+                    MessageBox.Show(Exp.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 End Try
 
                 If Not oProgressBar Is Nothing Then

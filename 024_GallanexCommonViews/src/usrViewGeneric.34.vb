@@ -198,7 +198,7 @@ Partial Public Class usrViewGeneric
                 If oItem.RowType = RowType.Record Then
                   ' retrieve the entity object to replace the field value
                   Dim oSubEntity As CustomSubEntityGallanex = Me.GetSubEntityItem(oItem.GetRow)
-                  ' A row without an entity is skipped in this path.
+                  ' A row without an entity is skipped, here and in the all-rows copy below.
                   If Not oSubEntity Is Nothing Then
                     ' copy the field values into the target row
                     oField.FieldDescriptorInto.SetValue(oSubEntity, oField.FieldDescriptorFrom.GetValue(oSubEntity))
@@ -234,9 +234,11 @@ Partial Public Class usrViewGeneric
                   If oRow.RowType = RowType.Record Then
                     ' retrieve the entity object to replace the field value
                     Dim oSubEntity As CustomSubEntityGallanex = Me.GetSubEntityItem(oRow.DataRow)
-                    ' copy the field values into the target row
-                    oField.FieldDescriptorInto.SetValue(oSubEntity, oField.FieldDescriptorFrom.GetValue(oSubEntity))
-                    oSubEntity.Update()
+                    If Not oSubEntity Is Nothing Then
+                      ' copy the field values into the target row
+                      oField.FieldDescriptorInto.SetValue(oSubEntity, oField.FieldDescriptorFrom.GetValue(oSubEntity))
+                      oSubEntity.Update()
+                    End If
                   End If
                 End If
               Next
@@ -289,9 +291,8 @@ Partial Public Class usrViewGeneric
         Dim currentCursor As Cursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
 
-        ' Counted before the loop, so the message reports every selected item, including rows
-        ' that are not Record rows and were never updated.
-        Dim i As Integer = Me.usrGridExGeneric.GridEX.SelectedItems.Count
+        ' Counted for each record that is updated, so the message reports those records.
+        Dim i As Integer = 0
 
         For Each oItem As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
           If oItem.RowType = RowType.Record Then
@@ -306,11 +307,14 @@ Partial Public Class usrViewGeneric
               ' Looked up by alias on every row. When no Completed field exists, the row is
               ' still saved by Update but nothing is set.
               oField = CustomSubEntity.GetFieldDescriptorByAlias("Completed", Me.EntityManager)
-              If Not oField Is Nothing Then
-                oField.SetValue(oSubEntity, True)
-              End If
+              If Not oSubEntity Is Nothing Then
+                If Not oField Is Nothing Then
+                  oField.SetValue(oSubEntity, True)
+                End If
 
-              oSubEntity.Update()
+                oSubEntity.Update()
+                i += 1
+              End If
             End If
           End If
         Next

@@ -347,8 +347,7 @@ Partial Public Class usrViewGeneric
 
                   Dim oCustomSubEntity As Classes.CustomSubEntityGallanex = GetCustomSubEntity(CType(oSelectedItem.GetRow, GridEXRow))
 
-                  ' Only this path checks for a missing entity. The all-rows copy below calls
-                  ' GetValue without that check.
+                  ' A row with no matching entity is skipped, here and in the all-rows copy below.
                   If Not oCustomSubEntity Is Nothing Then
                     Dim oObject As Object = f.FieldDescriptorFrom.GetValue(oCustomSubEntity)
                     f.FieldDescriptorInto.SetValue(oCustomSubEntity, oObject)
@@ -396,9 +395,11 @@ Partial Public Class usrViewGeneric
 
                     Dim oCustomSubEntity As Classes.CustomSubEntityGallanex = GetCustomSubEntity(oGridExRow)
                     ' Copy reads From and writes Into. From keeps its value, unlike in FieldSwap.
-                    Dim oObject As Object = f.FieldDescriptorFrom.GetValue(oCustomSubEntity)
-                    f.FieldDescriptorInto.SetValue(oCustomSubEntity, oObject)
-                    oCustomSubEntity.Update()
+                    If Not oCustomSubEntity Is Nothing Then
+                      Dim oObject As Object = f.FieldDescriptorFrom.GetValue(oCustomSubEntity)
+                      f.FieldDescriptorInto.SetValue(oCustomSubEntity, oObject)
+                      oCustomSubEntity.Update()
+                    End If
 
                   End If
 
@@ -520,6 +521,8 @@ Partial Public Class usrViewGeneric
 
         MessageBox.Show(updateCount.ToString & " record updated.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+      Else
+        If Not oProgressBar Is Nothing Then oProgressBar.Close()
       End If
 
     Catch ex As Exception
@@ -553,9 +556,9 @@ Partial Public Class usrViewGeneric
       Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
       System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-      ' The count is taken from all selected items before the loop and is the number reported at
-      ' the end.
-      intCount = Me.usrGridExGeneric.GridEX.SelectedItems.Count
+      ' The count is raised for each record that is updated and is the number reported at the
+      ' end.
+      intCount = 0
 
       For Each oSelectedItem As GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
 
@@ -572,10 +575,13 @@ Partial Public Class usrViewGeneric
             ' The Completed field is looked up by alias for each row. When no field has that
             ' alias, nothing is set, but Update is still called.
             Dim oFieldDescriptor As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("Completed", EntityManager)
-            If Not oFieldDescriptor Is Nothing Then
-              oFieldDescriptor.SetValue(oCustomSubEntity, True)
+            If Not oCustomSubEntity Is Nothing Then
+              If Not oFieldDescriptor Is Nothing Then
+                oFieldDescriptor.SetValue(oCustomSubEntity, True)
+              End If
+              oCustomSubEntity.Update()
+              intCount += 1
             End If
-            oCustomSubEntity.Update()
 
           End If
 
