@@ -412,6 +412,7 @@ Partial Public Class usrViewGeneric
         If LookupForm.ShowDialog = Windows.Forms.DialogResult.Yes Then
             HostApplication.UILookupManager.ShowAdvancedQuery(Nothing)
         End If
+        LookupForm.Dispose()
         LookupCountsUpdate()
         AryQueries = New ArrayList
         RefreshOptionsUI()
@@ -464,11 +465,13 @@ Partial Public Class usrViewGeneric
                     Dim FileName As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Queries\" & lvwitem.Cells("Key").Text & criteriaExt
                     If System.IO.File.Exists(FileName) Then
 
-                        Dim fs As New System.IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Queries\" & lvwitem.Cells("Key").Text & criteriaExt, System.IO.FileMode.Open)
-                        ' The criteria file is opened in Open mode and closed as soon as its
-                        ' criteria are loaded.
-                        Dim lookupCriteria() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                        fs.Close()
+                        Dim lookupCriteria() As Act.Framework.Lookups.Criteria
+                        Using fs As New System.IO.FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Queries\" & lvwitem.Cells("Key").Text & criteriaExt, System.IO.FileMode.Open)
+                            ' The criteria file is opened in Open mode and closed as soon as its
+                            ' criteria are loaded.
+                            lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                            fs.Close()
+                        End Using
                         ' Every criteria file is run as a contact lookup, whichever table this
                         ' view shows.
                         Dim lookup As ContactLookup = HostFramework.Lookups.LookupContactsReplace(lookupCriteria, True, True)

@@ -172,9 +172,10 @@ Partial Public Class usrViewGeneric
                     ' Every query row is re-run against its saved criteria file. A missing or
                     ' unreadable file jumps to the Catch, so rows after it keep their old counts.
                     For Each Row As Janus.Windows.GridEX.GridEXRow In GridEX_Queries.GetRows
-                        Dim fs As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Row.Cells("Key").Text & ext, FileMode.Open)
-                        Dim lookupCriteria As Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(fs)
-                        fs.Close()
+                        Dim lookupCriteria As Framework.Lookups.Criteria()
+                        Using fs As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Row.Cells("Key").Text & ext, FileMode.Open)
+                            lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                        End Using
                         oLookup = HostFramework.Lookups.LookupContactsReplace(lookupCriteria, True, True)
                         foundContacts = oLookup.GetContacts(Nothing)
                         ' N0 formats with group separators and no decimals, e.g. 12345 shows as

@@ -409,11 +409,12 @@ Partial Public Class usrViewGeneric
                         ' counts.
                         For Each drRow As GridEXRow In GridEX_Queries.GetRows
 
-                            Dim fpStream As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & drRow.Cells("Key").Text & sExtension, IO.FileMode.Open)
+                            Dim araCriteria As Criteria()
+                            Using fpStream As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & drRow.Cells("Key").Text & sExtension, IO.FileMode.Open)
 
-                            Dim araCriteria As Criteria() = HostFramework.Lookups.LoadLookupCriteria(fpStream)
+                                araCriteria = HostFramework.Lookups.LoadLookupCriteria(fpStream)
 
-                            fpStream.Close()
+                            End Using
 
                             ' This is a replace lookup, so each count comes only from this query's
                             ' criteria and not from earlier lookups.

@@ -734,6 +734,7 @@ Partial Public Class usrViewGeneric
         frm.oDataSetACT = dsQueries
         frm.BindGrid()
         If frm.ShowDialog = Windows.Forms.DialogResult.Yes Then HostApplication.UILookupManager.ShowAdvancedQuery(Nothing)
+        frm.Dispose()
         RefreshOptionsUI()
     End Sub
 
