@@ -42,8 +42,11 @@ Partial Public Class usrViewGeneric
 
         Try
             cFileStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            CriteriaArray = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
-            cFileStream.Close()
+            Try
+                CriteriaArray = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
+            Finally
+                cFileStream.Close()
+            End Try
 
             Try
                 cLookup = Me.HostFramework.Lookups.LookupCompaniesReplace(CriteriaArray)
@@ -130,8 +133,11 @@ Partial Public Class usrViewGeneric
 
         Try
             cFileStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            CriteriaArray = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
-            cFileStream.Close()
+            Try
+                CriteriaArray = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
+            Finally
+                cFileStream.Close()
+            End Try
 
             Try
                 cLookup = Me.HostFramework.Lookups.LookupGroupsReplace(CriteriaArray)
@@ -197,8 +203,11 @@ Partial Public Class usrViewGeneric
             Dim LookupLayoutName As String
 
             cFileStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            Me.CurrentLookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
-            cFileStream.Close()
+            Try
+                Me.CurrentLookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
+            Finally
+                cFileStream.Close()
+            End Try
 
             Try
                 Return Me.HostApplication.UILookupManager.LookupContact(Me.CurrentLookupCriteria)
@@ -240,8 +249,11 @@ Partial Public Class usrViewGeneric
             Dim LookupLayoutName As String
 
             cFileStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            Me.CurrentLookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
-            cFileStream.Close()
+            Try
+                Me.CurrentLookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(cFileStream)
+            Finally
+                cFileStream.Close()
+            End Try
 
             Try
                 Return Me.HostApplication.UILookupManager.LookupOpportunities(Me.CurrentLookupCriteria)
@@ -254,7 +266,11 @@ Partial Public Class usrViewGeneric
 
         Catch eLoadLookupException As LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & vbNewLine & vbNewLine & eLoadLookupException.Message.ToString & " : " & eLoadLookupException.InnerException.Message.ToString & vbNewLine & vbNewLine & "HINT: You may not have permission to read one of the fields in the query.", "Impact Suite", MessageBoxButtons.OK)
+                If eLoadLookupException.InnerException Is Nothing Then
+                    MessageBox.Show(cFilename & vbNewLine & vbNewLine & eLoadLookupException.Message.ToString & vbNewLine & vbNewLine & "HINT: You may not have permission to read one of the fields in the query.", "Impact Suite", MessageBoxButtons.OK)
+                Else
+                    MessageBox.Show(cFilename & vbNewLine & vbNewLine & eLoadLookupException.Message.ToString & " : " & eLoadLookupException.InnerException.Message.ToString & vbNewLine & vbNewLine & "HINT: You may not have permission to read one of the fields in the query.", "Impact Suite", MessageBoxButtons.OK)
+                End If
             End If
         Catch eLoadLookupException As Exception
             Gallanex.Common.Utilities.LogError.Write(eLoadLookupException, "GetOpportunityListFromCriteria:LoadLookupException")
@@ -308,9 +324,11 @@ Partial Public Class usrViewGeneric
                 Case Else
                     LoadXMLFile_Queries(Me.PreferencesEntity.FilterFileName)
             End Select
-            ' This second call clears the table and loads it again, so the rows bound below always
-            ' come from QueriesFileName, even for tables that loaded FilterFileName just above.
-            LoadXMLFile_Queries(Me.PreferencesEntity.QueriesFileName)
+            ' For tables other than the toolkit, this second call clears the table and loads it
+            ' again from QueriesFileName.
+            If Me.HostTableName <> ACTData.ACTTableName.Toolkit Then
+                LoadXMLFile_Queries(Me.PreferencesEntity.QueriesFileName)
+            End If
 
             Me.AryQueries = New Collections.ArrayList
 
@@ -513,7 +531,7 @@ Partial Public Class usrViewGeneric
                 ' Each row takes the rule's own format style, so the grid previews the colour the
                 ' rule applies.
                 e.Row.RowStyle = New Janus.Windows.GridEX.GridEXFormatStyle(GridRule.FormatStyle)
-                e.Row.CheckState = IIf(GridRule.Enabled, Janus.Windows.GridEX.RowCheckState.Unchecked, Janus.Windows.GridEX.RowCheckState.Checked)
+                e.Row.CheckState = IIf(GridRule.Enabled, Janus.Windows.GridEX.RowCheckState.Checked, Janus.Windows.GridEX.RowCheckState.Unchecked)
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "GridEX_ColorRules_FormattingRow")

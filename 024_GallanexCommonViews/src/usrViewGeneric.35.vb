@@ -267,8 +267,11 @@ Partial Public Class usrViewGeneric
             ' With FileMode.Open, a missing file raises an exception that the outer catch
             ' logs, and the rule then shows "0".
             oStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
-            oStream.Close()
+            Try
+                oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
+            Finally
+                oStream.Close()
+            End Try
 
             'Test for validation issues on lookups through the API
             Try
@@ -321,7 +324,7 @@ Partial Public Class usrViewGeneric
             ' The message box appears only while the panel is visible. Loads while it is
             ' hidden fail without a prompt.
             If Me.Visible Then
-                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + " : " + exHost.InnerException.Message.ToString & vbNewLine & vbNewLine & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + If(exHost.InnerException Is Nothing, "", " : " + exHost.InnerException.Message.ToString) & vbNewLine & vbNewLine & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetCompanyListFromCriteria:LoadLookupException")
@@ -398,8 +401,11 @@ Partial Public Class usrViewGeneric
         Try
 
             oStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
-            oStream.Close()
+            Try
+                oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
+            Finally
+                oStream.Close()
+            End Try
 
             'Test for validation issues on lookups through the API
             Try
@@ -445,7 +451,7 @@ Partial Public Class usrViewGeneric
 
         Catch exHost As Act.Framework.Lookups.LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + " : " + exHost.InnerException.Message.ToString & vbNewLine & vbNewLine & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + If(exHost.InnerException Is Nothing, "", " : " + exHost.InnerException.Message.ToString) & vbNewLine & vbNewLine & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetGroupListFromCriteria:LoadLookupException")
@@ -506,8 +512,11 @@ Partial Public Class usrViewGeneric
         Try
 
             oStream = New IO.FileStream(cFilename, IO.FileMode.Open)
-            oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
-            oStream.Close()
+            Try
+                oCriteriaCollection = HostFramework.Lookups.LoadLookupCriteria(oStream)
+            Finally
+                oStream.Close()
+            End Try
 
             'Test for validation issues on lookups through the API
             Try
@@ -530,7 +539,7 @@ Partial Public Class usrViewGeneric
 
         Catch exHost As Act.Framework.Lookups.LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + " : " + exHost.InnerException.Message.ToString & vbNewLine & vbNewLine & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & vbNewLine & vbNewLine & exHost.Message.ToString + If(exHost.InnerException Is Nothing, "", " : " + exHost.InnerException.Message.ToString) & vbNewLine & vbNewLine & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetContactListFromCriteria:LoadLookupException")

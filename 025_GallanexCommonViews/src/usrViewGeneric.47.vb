@@ -138,9 +138,10 @@ Partial Public Class usrViewGeneric
         Dim MyCompanyList As CompanyList = Nothing
 
         Try
-            Dim fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
-            Dim c() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim c() As Act.Framework.Lookups.Criteria
+            Using fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
+                c = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
 
             'test criteria to see if it throws an error
             Try
@@ -180,7 +181,7 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Act.Framework.Lookups.LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & " : " & ex.InnerException.Message.ToString & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & If(ex.InnerException Is Nothing, "", " : " & ex.InnerException.Message.ToString) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetCompanyListFromCriteria:LoadLookupException")
@@ -232,9 +233,10 @@ Partial Public Class usrViewGeneric
         Dim MyGroupList As GroupList = Nothing
 
         Try
-            Dim fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
-            Dim c() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim c() As Act.Framework.Lookups.Criteria
+            Using fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
+                c = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
 
             'test criteria to see if it throws an error
             Try
@@ -270,7 +272,7 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Act.Framework.Lookups.LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & " : " & ex.InnerException.Message.ToString & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & If(ex.InnerException Is Nothing, "", " : " & ex.InnerException.Message.ToString) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: This lookup could be from another database.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetGroupListFromCriteria:LoadLookupException")
@@ -313,9 +315,10 @@ Partial Public Class usrViewGeneric
     Private Function GetContactListFromCriteria(ByVal cFilename As String, ByRef cLookupAll As ContactLookup) As ContactList
 
         Try
-            Dim fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
-            Dim c() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim c() As Act.Framework.Lookups.Criteria
+            Using fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
+                c = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
 
             'test criteria to see if it throws an error
             Try
@@ -337,7 +340,7 @@ Partial Public Class usrViewGeneric
             ' The load error is shown only while the panel is visible. Otherwise the method just
             ' returns Nothing.
             If Me.Visible Then
-                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & " : " & ex.InnerException.Message.ToString & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & If(ex.InnerException Is Nothing, "", " : " & ex.InnerException.Message.ToString) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetContactListFromCriteria:LoadLookupException")
@@ -354,9 +357,10 @@ Partial Public Class usrViewGeneric
     Private Function GetOpportunityListFromCriteria(ByVal cFilename As String, ByRef cLookupAll As OpportunityLookup) As OpportunityList
 
         Try
-            Dim fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
-            Dim c() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-            fs.Close()
+            Dim c() As Act.Framework.Lookups.Criteria
+            Using fs As New System.IO.FileStream(cFilename, System.IO.FileMode.Open)
+                c = HostFramework.Lookups.LoadLookupCriteria(fs)
+            End Using
 
             'test criteria to see if it throws an error
             Try
@@ -374,7 +378,7 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Act.Framework.Lookups.LoadLookupException
             If Me.Visible Then
-                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & " : " & ex.InnerException.Message.ToString & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
+                MessageBox.Show(cFilename & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message.ToString & If(ex.InnerException Is Nothing, "", " : " & ex.InnerException.Message.ToString) & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "HINT: You may not have permission to read one of the fields in the query.", "Impact - Contact List Plus", MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetOpportunityListFromCriteria:LoadLookupException")
