@@ -320,19 +320,14 @@ Partial Public Class usrViewGeneric
 
                             If CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Value1 IsNot Nothing Then
 
-                                ' An IsNull rule whose Value1 is blank is skipped. Every other
-                                ' rule goes on to the column check.
-                                If CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).ConditionOperator = Janus.Windows.GridEX.ConditionOperator.IsNull _
-                                    And CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Value1.ToString.Trim = String.Empty Then
+                                ' Every rule, an IsNull rule with its blank Value1 too, goes on
+                                ' to the column check.
+                                If Not (CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Column Is Nothing) Then
+                                    ' The rule columns compare against the cell value. The
+                                    ' cleared column below compares against displayed text.
+                                    CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Column.CompareTarget = ColumnCompareTarget.Value
 
-                                Else
-                                    If Not (CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Column Is Nothing) Then
-                                        ' The rule columns compare against the cell value. The
-                                        ' cleared column below compares against displayed text.
-                                        CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition).Column.CompareTarget = ColumnCompareTarget.Value
-
-                                        usrGridExGeneric.GridEX.RootTable.FormatConditions.Add(CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition))
-                                    End If
+                                    usrGridExGeneric.GridEX.RootTable.FormatConditions.Add(CType(oColor, Janus.Windows.GridEX.GridEXFormatCondition))
                                 End If
                             End If
                         End If
