@@ -208,6 +208,7 @@ Partial Public Class usrViewGeneric
                                     Catch ex As Exception
                                         ListItem = New PickListItem(item.Name.ToString, "")
                                     End Try
+                                    AddPickListRow(DS.Tables("Rules"), item.Name.ToString, item.Name.ToString, EnabledFields)
                                 Next
                             Case "OPPORTUNITY PRODUCT"
                                 For Each item As Act.Framework.Opportunities.Product In HostFramework.Products.GetProducts(Nothing)
@@ -217,6 +218,7 @@ Partial Public Class usrViewGeneric
                                     Catch ex As Exception
                                         ListItem = New PickListItem(item.Name.ToString, "")
                                     End Try
+                                    AddPickListRow(DS.Tables("Rules"), item.Name.ToString, item.Name.ToString, EnabledFields)
                                 Next
                             Case "OPPORTUNITY STAGE"
                                 For Each thisProcess As Act.Framework.Opportunities.Process In HostFramework.StageManager.Processes
@@ -228,6 +230,7 @@ Partial Public Class usrViewGeneric
                                             Catch ex As Exception
                                                 ListItem = New PickListItem(thisStage.Name.ToString, "")
                                             End Try
+                                            AddPickListRow(DS.Tables("Rules"), thisStage.Name.ToString, thisStage.Name.ToString, EnabledFields)
                                         Next
                                     End If
                                 Next
@@ -263,9 +266,11 @@ Partial Public Class usrViewGeneric
                                 If HostTableName = ACTData.ACTTableName.HISTORIES Then
                                     'Define the default listing
                                     For Each item As HistoryType In HostFramework.Histories.GetHistoryTypes
+                                        AddPickListRow(DS.Tables("Rules"), item.Name.ToString, item.Name.ToString, EnabledFields)
                                     Next
                                 Else
                                     For Each item As NoteType In HostFramework.Notes.GetNoteTypes
+                                        AddPickListRow(DS.Tables("Rules"), item.Name.ToString, item.Name.ToString, EnabledFields)
                                     Next
                                 End If
                         End Select
@@ -291,6 +296,14 @@ Partial Public Class usrViewGeneric
         Return Nothing
 
     End Function
+
+    Private Sub AddPickListRow(ByVal Table As DataTable, ByVal Text As String, ByVal Key As String, ByVal EnabledFields As String)
+        Dim ThisRow As DataRow = Table.NewRow
+        ThisRow.Item("Column2") = Text
+        ThisRow.Item("Key") = Key
+        ThisRow.Item("IsEnabled") = EnabledFields.Contains(":" & Text & ":")
+        Table.Rows.Add(ThisRow)
+    End Sub
 
     ''' <summary>
     ''' Ticks while the control is hidden or being edited leave the timer running, so the refresh is
