@@ -58,20 +58,20 @@ Partial Public Class usrViewGeneric
 #Region "Event Handlers"
 
     ''' <summary>
-    ''' Decimal, Double, Int32 and Int64 columns disable the totals button here; every other data
-    ''' type enables it.
+    ''' Decimal, Double, Int32 and Int64 columns enable the totals button here; every other data
+    ''' type enables it too.
     ''' </summary>
     Private Sub PopupMenuColumns_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PopupMenuColumns.BeforePopup
         Try
             Dim EnableTotals As Boolean = True
             If Me.CurrentGridEXColumn.DataTypeCode = TypeCode.Decimal Then
-                EnableTotals = False
+                EnableTotals = True
             ElseIf Me.CurrentGridEXColumn.DataTypeCode = TypeCode.Double Then
-                EnableTotals = False
+                EnableTotals = True
             ElseIf Me.CurrentGridEXColumn.DataTypeCode = TypeCode.Int32 Then
-                EnableTotals = False
+                EnableTotals = True
             ElseIf Me.CurrentGridEXColumn.DataTypeCode = TypeCode.Int64 Then
-                EnableTotals = False
+                EnableTotals = True
             Else
                 EnableTotals = True
             End If
