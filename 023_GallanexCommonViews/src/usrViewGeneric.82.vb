@@ -214,8 +214,9 @@ Partial Public Class usrViewGeneric
             Return filterstring
 
         Catch ex As Exception
-            ' On failure the handlers are not re-attached, and the function returns Nothing.
+            ' On failure the handlers are re-attached, and the function returns Nothing.
             LogError.Write(ex, "ConvertFilterRowToString")
+            AddGridEXHandlers()
         End Try
 
     End Function
@@ -331,8 +332,9 @@ Partial Public Class usrViewGeneric
             Return filterstring
 
         Catch ex As Exception
-            ' On failure the handlers are not re-attached, and the function returns Nothing.
+            ' On failure the handlers are re-attached, and the function returns Nothing.
             LogError.Write(ex, "ConvertFilterRowToStringDataSet")
+            AddGridEXHandlers()
         End Try
 
     End Function

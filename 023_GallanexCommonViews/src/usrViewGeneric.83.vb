@@ -56,12 +56,12 @@ Partial Public Class usrViewGeneric
                         End If
                     End If
                     ' Only the null and empty tests may have no value. For every other operator an
-                    ' empty Value1 returns an empty string at once, and the child Conditions of
-                    ' this node are then never read.
+                    ' empty Value1 skips this node's own test, and only the child Conditions of
+                    ' this node are converted.
                     If FilterCondition.ConditionOperator <> ConditionOperator.IsNull And FilterCondition.ConditionOperator <> ConditionOperator.IsEmpty And FilterCondition.ConditionOperator <> ConditionOperator.NotIsNull And FilterCondition.ConditionOperator <> ConditionOperator.NotIsEmpty Then
                         If Value1 = String.Empty Then
                             'filter not needed on this field.
-                            Return String.Empty
+                            GoTo ConvertChildren
                         End If
                     End If
                     ' Brackets let field names with spaces or reserved words stand in the
@@ -152,13 +152,12 @@ Partial Public Class usrViewGeneric
                             ConditionString &= "<= '" & Value1 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.Between Then
-                            ' Between uses strict bounds here, so the end dates themselves are
-                            ' excluded. For example, 2024-03-01 to 2024-03-05 matches only the 2nd
-                            ' to the 4th.
-                            ConditionString &= "> '" & Value1 & "' AND " & FieldName & "< '" & Value2 & "'"
+                            ' Between includes both end dates. For example, 2024-03-01 to
+                            ' 2024-03-05 matches the 1st to the 5th.
+                            ConditionString &= ">= '" & Value1 & "' AND " & FieldName & "<= '" & Value2 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.NotBetween Then
-                            ConditionString &= "> '" & Value1 & "' AND  " & FieldName & " < '" & Value2 & "'"
+                            ConditionString = "(" & ConditionString & "< '" & Value1 & "' OR  " & FieldName & " > '" & Value2 & "')"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.IsNull Then
                             ConditionString &= " Is Null "
@@ -228,7 +227,7 @@ Partial Public Class usrViewGeneric
                             ConditionString &= " < '" & Value1.Replace("'", "''") & "'"
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.LessThanOrEqualTo Then
                             ConditionString &= " <= '" & Value1.Replace("'", "''") & "'"
-                        ElseIf FilterCondition.ConditionOperator = ConditionOperator.IsNull Then
+                        ElseIf FilterCondition.ConditionOperator = ConditionOperator.IsNull Or FilterCondition.ConditionOperator = ConditionOperator.IsEmpty Then
                             Select Case FilterCondition.Field.DataTypeCode
                                 Case TypeCode.Decimal
                                     'indicates no records
@@ -261,8 +260,8 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case Else
-                                    ' Between on non-date fields includes both ends, unlike the
-                                    ' date branch.
+                                    ' Between on non-date fields includes both ends, as the
+                                    ' date branch does.
                                     ConditionString &= " >= '" & Value1.Replace("'", "''") & "' AND  " & FieldName & " <= '" & Value2.Replace("'", "''") & "'"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.NotBetween Then
@@ -270,9 +269,9 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     ConditionString &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case Else
-                                    ' NotBetween is written as an OR of the two outer sides, and
-                                    ' each bound itself still matches.
-                                    ConditionString &= " <= '" & Value1.Replace("'", "''") & "' OR  " & FieldName & " >= '" & Value2.Replace("'", "''") & "'"
+                                    ' NotBetween is written as a parenthesised OR of the two outer
+                                    ' sides, and neither bound matches.
+                                    ConditionString = "(" & ConditionString & " < '" & Value1.Replace("'", "''") & "' OR  " & FieldName & " > '" & Value2.Replace("'", "''") & "')"
                             End Select
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.[In] Then
                             ' Value1 is enumerated at run time as a list of choices, and the field
@@ -307,6 +306,7 @@ Partial Public Class usrViewGeneric
                         End If
                     End If
                 End If
+ConvertChildren:
                 ' Children are converted by ConvertFilterConditionToString with no TableName, so
                 ' the table prefixing and ACTIVITY handling above do not apply to them. Any child
                 ' whose LogicalOperator is None is set to And on the caller's own tree, not on a
@@ -433,7 +433,7 @@ Partial Public Class usrViewGeneric
                             ConditionString &= "> '" & Value1 & "' AND " & FieldName & "< '" & Value2 & "'"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.NotBetween Then
-                            ConditionString &= "> '" & Value1 & "' AND  " & FieldName & " < '" & Value2 & "'"
+                            ConditionString = "(" & ConditionString & "< '" & Value1 & "' OR  " & FieldName & " > '" & Value2 & "')"
 
                         ElseIf FilterCondition.ConditionOperator = ConditionOperator.IsNull Then
                             ConditionString &= " Is Null "

@@ -21,8 +21,8 @@ Partial Public Class usrViewGeneric
 
     ''' <summary>
     ''' Turns one Janus filter condition and its children into SQL WHERE text. It returns an
-    ''' empty string for a null condition, a condition with no field, a missing required value,
-    ''' or any error, which is logged.
+    ''' empty string for a null condition, a condition with no field, a missing required value
+    ''' with no child conditions, or any error, which is logged.
     ''' </summary>
     Private Function ConvertFilterConditionToString(ByVal FilterCondition As Janus.Data.IJanusCondition, ByVal ConvertDataMember As Boolean) As String
 
@@ -66,7 +66,7 @@ Partial Public Class usrViewGeneric
 
                 If strValue1 = String.Empty Then
 
-                    Return String.Empty
+                    GoTo ConvertChildren
 
                 End If
 
@@ -144,13 +144,13 @@ Partial Public Class usrViewGeneric
 
                 ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
 
-                    ' Both bounds are exclusive here. The upper bound already carries the
-                    ' extra day added when Value2 was formatted.
-                    strWhere &= "> '" & strValue1.Replace("'", "''") & "' AND " & strWhereField & "< '" & strValue2.Replace("'", "''") & "'"
+                    ' The upper bound is exclusive, but it already carries the extra day added
+                    ' when Value2 was formatted, so both end dates are included.
+                    strWhere &= ">= '" & strValue1.Replace("'", "''") & "' AND " & strWhereField & "< '" & strValue2.Replace("'", "''") & "'"
 
                 ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
 
-                    strWhere &= "> '" & strValue1.Replace("'", "''") & "' AND  " & strWhereField & " < '" & strValue2.Replace("'", "''") & "'"
+                    strWhere = "(" & strWhere & "< '" & strValue1.Replace("'", "''") & "' OR  " & strWhereField & " >= '" & strValue2.Replace("'", "''") & "')"
 
                 ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Then
 
@@ -249,7 +249,7 @@ Partial Public Class usrViewGeneric
                 ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
 
                     strWhere &= " <= '" & strValue1.Replace("'", "''") & "'"
-                ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Then
+                ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Or FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsEmpty Then
 
                     Select Case FilterCondition.Field.DataTypeCode
                         Case TypeCode.Decimal
@@ -297,7 +297,7 @@ Partial Public Class usrViewGeneric
                         Case TypeCode.Boolean
                             strWhere &= " = '" & strValue1.Replace("'", "''") & "'"
                         Case Else
-                            strWhere &= " <= '" & strValue1.Replace("'", "''") & "' OR  " & strWhereField & " >= '" & strValue2.Replace("'", "''") & "'"
+                            strWhere = "(" & strWhere & " < '" & strValue1.Replace("'", "''") & "' OR  " & strWhereField & " > '" & strValue2.Replace("'", "''") & "')"
                     End Select
 
                 ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.In Then
@@ -337,6 +337,7 @@ Partial Public Class usrViewGeneric
 
             End If
 
+ConvertChildren:
             ' Child conditions are appended after this condition's own clause, each joined by
             ' its own logical operator. A child whose operator is None is set to And, and that
             ' value is written back onto the child object.
