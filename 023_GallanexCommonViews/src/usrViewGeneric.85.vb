@@ -51,6 +51,7 @@ Partial Public Class usrViewGeneric
         If usrGridExGeneric.GridEX.FilterMode = FilterMode.Automatic Then
             ' GetValue reads the grid's current row, so the grid is moved to row -2, the filter
             ' row, before the cells are read.
+            Dim iCurrentRow As Integer = usrGridExGeneric.GridEX.Row
             usrGridExGeneric.GridEX.Row = -2
             For Each Col As GridEXCell In usrGridExGeneric.GridEX.FilterRow.Cells
                 If Col.Column.Visible = True Then
@@ -72,6 +73,7 @@ Partial Public Class usrViewGeneric
                     End If
                 End If
             Next
+            usrGridExGeneric.GridEX.Row = iCurrentRow
 
         End If
 
@@ -276,7 +278,7 @@ Partial Public Class usrViewGeneric
                 Dim DuplicateReport As New Gallanex.Common.Reporting.Gallanex.ReportDesigner.XtraReportAlert
 
                 DuplicateReport.LoadLayout(sDuplicateReminder)
-                DuplicateReport.ReportPath = sDuplicateReminder
+                DuplicateReport.ReportPath = ReportPath() & newAlertName
                 DuplicateReport.CurrentDatabase = ReportCurrentDatabase()
                 DuplicateReport.CurrentConnectionString = Me.HostFramework.CurrentACTOLEDB2
                 DuplicateReport.ReportDataSet = ""
@@ -485,13 +487,14 @@ Partial Public Class usrViewGeneric
 
                 ' The inner Try keeps a designer failure from skipping the cursor reset below.
                 Cursor.Current = Cursors.WaitCursor
-                Dim ribbonForm As New Reporting.frmReportDesigner(ReportLoaded, Reporting.Data.SecurityRoles.Public, GallanexEnumorators.ProductMode.Impact, False, Me.CurrentWorkGroupFolder, HostApplication.PADFileToOpen, False, AutomationType.Alert)
-                Cursor.Current = Cursors.WaitCursor
+                Using ribbonForm As New Reporting.frmReportDesigner(ReportLoaded, Reporting.Data.SecurityRoles.Public, GallanexEnumorators.ProductMode.Impact, False, Me.CurrentWorkGroupFolder, HostApplication.PADFileToOpen, False, AutomationType.Alert)
+                    Cursor.Current = Cursors.WaitCursor
 
-                ribbonForm.ActiveTab("SCHEDULE", True)
-                ' ShowDialog blocks, so the cursor goes back to default only after the designer
-                ' closes.
-                ribbonForm.ShowDialog()
+                    ribbonForm.ActiveTab("SCHEDULE", True)
+                    ' ShowDialog blocks, so the cursor goes back to default only after the designer
+                    ' closes.
+                    ribbonForm.ShowDialog()
+                End Using
             Catch ex As Exception
                 LogError.Write(ex, "LoadRepxFile:ribbonForm")
             End Try

@@ -343,7 +343,7 @@ Partial Public Class usrViewGeneric
                 ' them.
                 XtraReportAlert.LoadLayout(newLocationPath)
 
-                XtraReportAlert.ReportPath = newLocationPath
+                XtraReportAlert.ReportPath = ReportPath() & newReportName
                 XtraReportAlert.CurrentDatabase = ReportCurrentDatabase()
                 XtraReportAlert.CurrentConnectionString = HostFramework.CurrentACTOLEDB2
                 XtraReportAlert.ReportDataSet = ""
