@@ -238,7 +238,7 @@ Partial Public Class usrViewGeneric
 
                     ' An ID not found in the table opens nothing.
                     For Each dtrAlert As DataRow In (dsNotificationTable.Tables(0).Rows)
-                        If dtrAlert("ID") = strNotificationIDToEdit Then
+                        If Not IsDBNull(dtrAlert("ID")) AndAlso dtrAlert("ID") = strNotificationIDToEdit Then
                             NotificationEdit(dtrAlert)
                             Exit For
                         End If
@@ -259,7 +259,7 @@ Partial Public Class usrViewGeneric
     ''' </summary>
     Private Sub NotificationEdit(ID As String, lfromMenu As Boolean)
         For Each dtrAlert As DataRow In (dsNotificationTable.Tables(0).Rows)
-            If dtrAlert("ID") = ID Then
+            If Not IsDBNull(dtrAlert("ID")) AndAlso dtrAlert("ID") = ID Then
                 NotificationEdit(dtrAlert)
                 Exit For
             End If
@@ -273,7 +273,7 @@ Partial Public Class usrViewGeneric
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Dim Tag = ""
+            Dim Tag = Me.EntityName
 
             Dim ACTTableEntity As ACTData.ACTTableName = ACTData.ACTTableName.Contacts
 
