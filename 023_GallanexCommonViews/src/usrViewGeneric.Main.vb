@@ -195,10 +195,10 @@ Partial Public Class usrViewGeneric
             If sfdExcelFile.ShowDialog() = DialogResult.OK Then
                 FilePathAndName = sfdExcelFile.FileName
                 Cursor.Current = Cursors.WaitCursor
-                ' EndsWith is case-sensitive here, so only lower-case extensions select the XML
+                ' The extension test ignores case, so .xml and .csv in any case select the XML
                 ' and CSV branches. Every other name, including .doc, goes through the GridEX
                 ' Excel exporter.
-                If FilePathAndName.EndsWith("xml") Then
+                If FilePathAndName.EndsWith("xml", StringComparison.OrdinalIgnoreCase) Then
 
                     ' The override is set before the refresh and cleared in Finally, so it lasts
                     ' only for this export. The cast below requires the grid's DataSource to be a
@@ -207,7 +207,7 @@ Partial Public Class usrViewGeneric
                     RefreshList()
                     DirectCast(usrGridExGeneric.GridEX.DataSource, DataTable).WriteXml(FilePathAndName, XmlWriteMode.WriteSchema)
                     If File.Exists(FilePathAndName) Then Process.Start(FilePathAndName)
-                ElseIf FilePathAndName.EndsWith("csv") Then
+                ElseIf FilePathAndName.EndsWith("csv", StringComparison.OrdinalIgnoreCase) Then
                     If VirtualMode = True Then
                         ' The exporter returns the path it wrote, and that path replaces the
                         ' chosen one for the existence check and for opening below.
@@ -221,7 +221,7 @@ Partial Public Class usrViewGeneric
                     FilePathAndName = GridEx.GridExFunctions.ExportToExcelGridEXExporter(usrGridExGeneric.GridEX, FilePathAndName)
                 End If
                 ' XML output was already opened above through the shell, so it is excluded here.
-                If File.Exists(FilePathAndName) And Not FilePathAndName.EndsWith("xml") Then GridExFunctions.DocumentOpenWithExcel(FilePathAndName)
+                If File.Exists(FilePathAndName) And Not FilePathAndName.EndsWith("xml", StringComparison.OrdinalIgnoreCase) Then GridExFunctions.DocumentOpenWithExcel(FilePathAndName)
                 System.Threading.Thread.Sleep(1000)
                 Application.DoEvents()
             End If
@@ -270,10 +270,11 @@ Partial Public Class usrViewGeneric
     End Sub
     ''' <summary>
     ''' The host and grid handlers are detached before the designer opens so their events do not
-    ''' fire while it edits the grid. They are re-attached at the end and in the LockDown branch; an
-    ''' exception caught by the outer handler leaves them detached.
+    ''' fire while it edits the grid. They are re-attached at the end and in the LockDown branch; the
+    ''' outer handler also re-attaches them if an exception arrives while they are detached.
     ''' </summary>
     Private Sub OpenDesigner(ByVal TabKey As String)
+        Dim handlersDetached As Boolean = False
         Try
             PopupMenuGeneric.HidePopup()
             Cursor.Current = Cursors.WaitCursor
@@ -285,6 +286,7 @@ Partial Public Class usrViewGeneric
 
             RemoveHostAppplicationHandlers()
             RemoveGridEXHandlers()
+            handlersDetached = True
 
             ' If the session has dropped, it logs on again with the startup credentials,
             ' decrypting the stored password only for this call. If logon still fails, the
@@ -342,6 +344,7 @@ Partial Public Class usrViewGeneric
                 ' System Tools - Customize Columns
                 If ApplicationMode = GallanexEnumorators.ApplicationMode.LockDown Then
                     MessageBox.Show("You do not have privileges to change setting because you are in LockDown mode.'", "Impact", MessageBoxButtons.OK)
+                    handlersDetached = False
                     AddHostAppplicationHandlers()
                     AddGridEXHandlers()
                     Exit Sub
@@ -353,11 +356,13 @@ Partial Public Class usrViewGeneric
                     If Computer.isMobile() Then
                         ' prefChart and prefPivot are still Nothing here if their construction
                         ' threw above, and both designer calls dereference them.
-                        Dim odesigner As New frmDesignerMobile(HostApplication, HostFramework, ApplicationMode, usrGridExGeneric.GridEX, prefChart.ChartControl1, prefPivot.PivotGridControl1, HostTableName, EntityName, EntityManager, Preferences.LoadModulesDataSet(HostFramework), dsColorsRule, AryColorRules, Preferences, PreferencesEntity, EntityViewMode, EntityTabMode, TabKey, VirtualMode, dt)
-                        selection = odesigner.ShowDialog(ParentForm)
+                        Using odesigner As New frmDesignerMobile(HostApplication, HostFramework, ApplicationMode, usrGridExGeneric.GridEX, prefChart.ChartControl1, prefPivot.PivotGridControl1, HostTableName, EntityName, EntityManager, Preferences.LoadModulesDataSet(HostFramework), dsColorsRule, AryColorRules, Preferences, PreferencesEntity, EntityViewMode, EntityTabMode, TabKey, VirtualMode, dt)
+                            selection = odesigner.ShowDialog(ParentForm)
+                        End Using
                     Else
-                        Dim odesigner As New frmDesigner((HostApplication), HostFramework, ApplicationMode, usrGridExGeneric.GridEX, prefChart.ChartControl1, prefPivot.PivotGridControl1, HostTableName, EntityName, EntityManager, Preferences.LoadModulesDataSet(HostFramework), dsColorsRule, AryColorRules, Preferences, PreferencesEntity, EntityViewMode, EntityTabMode, TabKey, VirtualMode, dt)
-                        selection = odesigner.ShowDialog(ParentForm)
+                        Using odesigner As New frmDesigner((HostApplication), HostFramework, ApplicationMode, usrGridExGeneric.GridEX, prefChart.ChartControl1, prefPivot.PivotGridControl1, HostTableName, EntityName, EntityManager, Preferences.LoadModulesDataSet(HostFramework), dsColorsRule, AryColorRules, Preferences, PreferencesEntity, EntityViewMode, EntityTabMode, TabKey, VirtualMode, dt)
+                            selection = odesigner.ShowDialog(ParentForm)
+                        End Using
                     End If
                     IsWindowsTouchScroll = True
                     Try
@@ -441,12 +446,17 @@ Partial Public Class usrViewGeneric
 
                 End If
             End If
+            handlersDetached = False
             AddHostAppplicationHandlers()
 
             AddGridEXHandlers()
 
         Catch ex As Exception
             LogError.Write(ex, "OpenGridExDesigner")
+            If handlersDetached Then
+                AddHostAppplicationHandlers()
+                AddGridEXHandlers()
+            End If
         End Try
 
     End Sub

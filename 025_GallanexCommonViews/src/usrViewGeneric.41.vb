@@ -94,6 +94,7 @@ Partial Public Class usrViewGeneric
         End Try
     End Sub
     Private Sub OpenDesigner(ByVal TabKey As String)
+        Dim handlersDetached As Boolean = False
         Try
             Me.ContextMenuGeneric.Close()
             Cursor.Current = Cursors.WaitCursor
@@ -101,10 +102,11 @@ Partial Public Class usrViewGeneric
             LayoutAddColumnsFieldDescriptors()
             SavePreferences()
             RemoveHostAppplicationHandlers()
-            ' LoadingRow is detached while the designer edits the grid and reattached only on OK
-            ' or Cancel, each time before RefreshList, so rows loaded by that refresh get the
-            ' handler again.
+            ' LoadingRow is detached while the designer edits the grid and reattached on OK or
+            ' Cancel, each time before RefreshList, so rows loaded by that refresh get the
+            ' handler again. On an error the outer handler reattaches it.
             RemoveHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
+            handlersDetached = True
             ' The session may have dropped while the view stayed open. The stored password is
             ' decrypted only for this logon call.
             If Not Me.HostFramework.IsLoggedOn Then HostFrameworkLogOn(Me.StartupPadfile, Me.StartupUsername, Gallanex.Common.Utilities.Security.Decrypt(Me.Startuppw))
@@ -154,6 +156,7 @@ Partial Public Class usrViewGeneric
 
                 Dim oRes As DialogResult = DialogResult.Cancel
                 oRes = frm.ShowDialog(ParentForm)
+                frm.Dispose()
                 ' This lets pending window messages run after the dialog closes and before the
                 ' view is rebuilt.
                 Application.DoEvents()
@@ -189,6 +192,11 @@ Partial Public Class usrViewGeneric
             AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "OpenGridExDesigner")
+            If handlersDetached Then
+                AddHostAppplicationHandlers()
+                RemoveHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
+                AddHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
+            End If
         End Try
 
     End Sub
