@@ -222,6 +222,11 @@ Partial Public Class UsrViewTaskList : Inherits UserControl
 
           Dim oActivity As Activity
           oActivity = usrGridEXActivities.GridExActivities.GetRow(usrGridEXActivities.GridExActivities.Row).DataRow.item("ACTActivity")
+          If oActivity Is Nothing Then
+            AddHostAppplicationHandlers()
+            MessageBox.Show("Could not find activity." & vbCr & "It may have been removed or cleared.", "I-Tasks/Activities", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+          End If
           ' One row toggles state: a cleared activity is uncleared, any other activity is cleared
           ' using the same edit-style rules as Edit.
           If oActivity.IsCleared = True Then
@@ -306,13 +311,14 @@ Partial Public Class UsrViewTaskList : Inherits UserControl
             ' Activity objects are gathered into a separate list first, and the deletion loop
             ' walks that list rather than the grid selection.
             Dim arrActivities As New ArrayList
+            Dim blnEraseFailed As Boolean = False
 
             For Each oSeletedRow As Janus.Windows.GridEX.GridEXSelectedItem In usrGridEXActivities.GridExActivities.SelectedItems
               arrActivities.Add(oSeletedRow.GetRow.DataRow.item("ACTActivity"))
             Next
             For Each oActivity As Activity In arrActivities
               Dim oAccessor As ActivityAccessor = New ActivityAccessor(oActivity.AccessorId, oActivity.AccessorName, Nothing)
-              ' A failure on one activity is swallowed so the rest are still erased; that activity
+              ' A failure on one activity is logged so the rest are still erased; that activity
               ' also takes no progress step.
               Try
                 Classes.Activities.DeleteActivity(HostFramework, oActivity, oAccessor, False)
@@ -320,8 +326,13 @@ Partial Public Class UsrViewTaskList : Inherits UserControl
                   oProgressBar.ProgressBar1.PerformStep()
                 End If
               Catch ex As Exception
+                LogError.Write(ex, "Erase_Multiple_Activities_Click:DeleteActivity")
+                blnEraseFailed = True
               End Try
             Next
+            If blnEraseFailed Then
+              MessageBox.Show("One or more activities could not be erased.", "I-Tasks/Activities", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
           Catch ex As Exception
             LogError.Write(ex, "Erase_Multiple_Activities_Click:DeleteActivity")
           End Try
@@ -338,6 +349,7 @@ Partial Public Class UsrViewTaskList : Inherits UserControl
           If oProgressBar.Visible = True Then
             oProgressBar.Visible = False
           End If
+          oProgressBar.Dispose()
           ' SkipRefresh is cleared before the refresh so the list reload is not suppressed.
           Me.SkipRefresh = False
           RefreshTaskListPlus()

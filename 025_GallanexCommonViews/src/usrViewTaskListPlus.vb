@@ -89,6 +89,11 @@ Partial Public Class UsrViewTaskList
                 RemoveHostAppplicationHandlers()
 
                 Dim oActivity As Activity = usrGridEXActivities.GridExActivities.GetRow(usrGridEXActivities.GridExActivities.Row).DataRow.item("ACTActivity")
+                If oActivity Is Nothing Then
+                    AddHostAppplicationHandlers()
+                    MessageBox.Show("Could not find activity." & Chr(13) & "It may have been removed or cleared.", "Impact - Task List Plus", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Exit Sub
+                End If
 
                 ' This command toggles: a cleared activity is uncleared, and any other activity is
                 ' cleared.
@@ -205,6 +210,7 @@ Partial Public Class UsrViewTaskList
 
             Catch ex As Exception
                 LogError.Write(ex, "Erase_Multiple_Activities_Click:DeleteActivity")
+                MessageBox.Show("One or more activities could not be erased.", "Impact - Task List Plus", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
 
             ' AllowDelete is switched on only long enough for Delete to remove the selected rows
@@ -217,6 +223,7 @@ Partial Public Class UsrViewTaskList
             AddHostAppplicationHandlers()
 
             If oProgressBar.Visible Then oProgressBar.Visible = False
+            oProgressBar.Dispose()
 
             SkipRefresh = False
 
