@@ -25,7 +25,7 @@ Partial Public Class UsrViewTaskList
     ''' </summary>
     Private Sub GridEXDateRange_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXDateRange.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Select Case usrGridEXActivities.GridExActivities.HitTest(e.X, e.Y)
+            Select Case GridEXDateRange.HitTest(e.X, e.Y)
                 ' Header and filter-row clicks fall through without opening the menu.
                 Case GridArea.ColumnHeaders
                 Case GridArea.FilterRow
