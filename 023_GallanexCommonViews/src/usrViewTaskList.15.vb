@@ -68,7 +68,7 @@ Partial Public Class UsrViewTaskList
 
             Dim Answer As DialogResult = oSelectEntity.ShowDialog
             If Answer = DialogResult.OK Then
-                If oSelectEntity.SelectedCompanies.Count = 0 Then
+                If oSelectEntity.SelectedGroups.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v12", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
@@ -94,7 +94,7 @@ Partial Public Class UsrViewTaskList
                     If item.RowType = RowType.Record Then
                         If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.ProgressBar1.PerformStep()
 
-                        oActivity = Nothing
+                        oActivity = item.GetRow.DataRow.Item("ACTActivity")
                         If Not oActivity Is Nothing Then
                             ' SetGroups overwrites the activity's group list, while the append
                             ' path adds each chosen group one at a time.
@@ -245,8 +245,8 @@ Partial Public Class UsrViewTaskList
                     If Not oProgressBar Is Nothing Then oProgressBar.Close()
                     Cursor.Current = oldCursor
                     RefreshTaskListPlus()
-                ' Abort makes the same setProjectSubEntity call as OK with the dialog's current
-                ' selection, and has no empty-name check.
+                ' Abort removes the project relation from each selected activity, and has no
+                ' empty-name check.
                 Case DialogResult.Abort
 
                     If usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
@@ -269,7 +269,7 @@ Partial Public Class UsrViewTaskList
                             Dim oactivity As Act.Framework.Activities.Activity = Nothing
                             oactivity = item.GetRow.DataRow.Item("ACTActivity")
                             If Not oactivity Is Nothing Then
-                                Gallanex.Common.Classes.CustomSubEntityRelations.setProjectSubEntity(HostFramework, EntityDataMode, oactivity, frmSelect.GetSelectedParentEntityID.ToString, frmSelect.GetSelectedParentEntityName)
+                                Gallanex.Common.Classes.CustomSubEntityRelations.DeleteRelationRow(HostFramework, Gallanex.Common.Utilities.GallanexEnumorators.EntityDataMode.OpenForDelete, oactivity)
                             End If
                         End If
                     Next

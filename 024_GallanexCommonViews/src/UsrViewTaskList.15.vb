@@ -507,7 +507,7 @@ Partial Public Class UsrViewTaskList
                     RefreshTaskListPlus()
 
                 ' An Abort result from the selection dialog takes this branch; it walks the same
-                ' rows and passes the dialog's current parent ID and name, titled as unattaching.
+                ' rows and removes each activity's project relation.
                 Case MsgBoxResult.Abort
                     If usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
                         oProgressBar = New frmProgressBar
@@ -537,7 +537,7 @@ Partial Public Class UsrViewTaskList
 
                             If Not oActivity Is Nothing Then
 
-                                CustomSubEntityRelations.setProjectSubEntity(HostFramework, EntityDataMode, oActivity, ofrm.GetSelectedParentEntityID.ToString, ofrm.GetSelectedParentEntityName())
+                                CustomSubEntityRelations.DeleteRelationRow(HostFramework, GallanexEnumorators.EntityDataMode.View, oActivity)
                             End If
                         End If
                     Next

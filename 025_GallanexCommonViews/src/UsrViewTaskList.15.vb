@@ -57,7 +57,7 @@ Partial Public Class UsrViewTaskList
 
             If FrmGroup.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 'Prevent Null.  
-                If FrmGroup.SelectedCompanies.Count = 0 Then
+                If FrmGroup.SelectedGroups.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 Else
@@ -88,6 +88,7 @@ Partial Public Class UsrViewTaskList
                             Dim objACT As Activity = Nothing
                             'Handle Grid Level Errors (if the activity has been shadowed, the grid will not find this row.
                             'Therefore the object will be null, and we skip it
+                            objACT = CType(Row.GetRow.DataRow.item("ACTActivity"), Activity)
                             If Not objACT Is Nothing Then
                                 ' Replace hands over the whole selection in one SetGroups call.
                                 ' Append adds the groups one at a time, so existing groups are
@@ -245,9 +246,9 @@ Partial Public Class UsrViewTaskList
                         System.Windows.Forms.Cursor.Current = CurrentCursor
                         Me.RefreshTaskListPlus()
                     End If
-                ' The dialog returns Abort from its unattach button. Rows then go to
-                ' setProjectSubEntity with whatever parent ID and name the dialog currently
-                ' reports. Unlike the OK branch, there is no check for an empty name here.
+                ' The dialog returns Abort from its unattach button. The project relation is
+                ' then removed from each row's activity. Unlike the OK branch, there is no check
+                ' for an empty name here.
                 Case DialogResult.Abort 'Ignore Button
                     'Unattach From Parent Button
                     If Me.usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
@@ -268,7 +269,7 @@ Partial Public Class UsrViewTaskList
                             Dim objACT As Activity = Nothing
                             objACT = CType(Row.GetRow.DataRow.item("ACTActivity"), Activity)
                             If Not objACT Is Nothing Then
-                                Gallanex.Common.Classes.CustomSubEntityRelations.setProjectSubEntity(HostFramework, Me.EntityDataMode, objACT, frmSelectEntity.GetSelectedParentEntityID().ToString(), frmSelectEntity.GetSelectedParentEntityName())
+                                Gallanex.Common.Classes.CustomSubEntityRelations.DeleteRelationRow(Me.HostFramework, GallanexEnumorators.EntityDataMode.Separate, objACT)
                             End If
                         End If
                     Next
