@@ -360,7 +360,7 @@ Partial Public Class UsrViewTaskList
                     d2 = Date.Today.Subtract(New TimeSpan(1))
                 Case "Past"
                     d1 = Date.Parse(minDate)
-                    d2 = Date.Today.AddDays(-1)
+                    d2 = Date.Today.Subtract(New TimeSpan(1))
                 Case "Future"
                     d1 = Date.Today.AddDays(1)
                     d2 = Date.Parse(maxDate)

@@ -84,7 +84,7 @@ Partial Public Class UsrViewTaskList
                     Me.TaskListLastRefreshTime = 0
                 Case "Past"
                     StartDate = Date.Parse(strMinSmallDateTime)
-                    EndDate = Today.AddDays(-1)
+                    EndDate = Today.Subtract(New System.TimeSpan(1))
                 Case "Future"
                     StartDate = Today.AddDays(1)
                     EndDate = Date.Parse(strMaxSmallDateTime)
@@ -131,8 +131,8 @@ Partial Public Class UsrViewTaskList
                 Case "Next Month"
                     ' DateAdd rolls the year over, so in December the month is 1 and the year is
                     ' the next one. The end is one tick before the first of the month after that.
-                    StartDate = CDate(Month(DateAdd("m", 1, Today)) & "/01/" & Year(DateAdd("m", 1, Today)))
-                    EndDate = Date.Parse(Month(DateAdd("m", 2, Today)) & "/01/" & Year(DateAdd("m", 2, Today))).Subtract(New System.TimeSpan(1))
+                    StartDate = New DateTime(Year(DateAdd("m", 1, Today)), Month(DateAdd("m", 1, Today)), 1)
+                    EndDate = New DateTime(Year(DateAdd("m", 2, Today)), Month(DateAdd("m", 2, Today)), 1).Subtract(New System.TimeSpan(1))
                 Case "Custom..."
                     Try
                         ' An empty or unparsable stored start or end falls back to the full
@@ -219,7 +219,11 @@ Partial Public Class UsrViewTaskList
             ' Assigning to the function name sets the return value.
             GetActivities = Gallanex.Common.Classes.Activities.GetActivitiesForTaskList(Me.HostFramework, StartDate, EndDate, aTypes, aPriorities, aUsers, (Me.PreferencesTLP.GetValue("Show Cleared Tasks") = "TRUE"), (Me.PreferencesTLP.GetValue("Show Private") = "TRUE"), (Me.PreferencesTLP.GetValue("Only Show Timeless") = "TRUE"), New ActivityFieldDescriptor(CType(46, ActivityField)), System.ComponentModel.ListSortDirection.Ascending)
         Catch ex As Exception
-            LogError.Write(ex, "GetActivities - " + GridEXDateRange.SelectedItems(0).GetRow.DataRow.key)
+            If GridEXDateRange.SelectedItems.Count <> 0 Then
+                LogError.Write(ex, "GetActivities - " + GridEXDateRange.SelectedItems(0).GetRow.DataRow.key)
+            Else
+                LogError.Write(ex, "GetActivities - ")
+            End If
             Return Nothing
         End Try
     End Function
