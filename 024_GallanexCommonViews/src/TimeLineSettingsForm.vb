@@ -32,6 +32,10 @@ Public Class TimeLineSettingsForm
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub FillCombos()
+        Me.cboLabelBorderStyle.Items.Clear()
+        Me.cboFirstDay.Items.Clear()
+        Me.cboFirstWeek.Items.Clear()
+
         Me.cboLabelBorderStyle.Items.Add(ItemsLineStyle.None)
         Me.cboLabelBorderStyle.Items.Add(ItemsLineStyle.ThreeD)
         Me.cboLabelBorderStyle.Items.Add(ItemsLineStyle.FlatBorder)
@@ -152,8 +156,8 @@ Public Class TimeLineSettingsForm
     ''' <param name="timeLine"></param>
     ''' <remarks></remarks>
     Public Sub ShowSettingForm(ByVal timeLine As TimeLine)
-        ' Items are appended without clearing, so each call on the same instance adds the entries
-        ' again. The SelectedItem assignments below match only items already in the lists.
+        ' The lists are cleared and refilled on each call. The SelectedItem assignments below
+        ' match only items already in the lists.
         FillCombos()
 
         mTimeLine = timeLine
@@ -161,9 +165,7 @@ Public Class TimeLineSettingsForm
         Try
             ' Only this mode checks the box. On OK, any other mode is written back as
             ' ItemWidthLimitedByDay.
-            If mTimeLine.ItemSizeMode = Janus.Windows.TimeLine.ItemSizeMode.AllowItemToExceedWidthInternal Then
-                Me.chkLabelLonger.Checked = True
-            End If
+            Me.chkLabelLonger.Checked = (mTimeLine.ItemSizeMode = Janus.Windows.TimeLine.ItemSizeMode.AllowItemToExceedWidthInternal)
 
             ' A value that is not in the list leaves nothing selected. SaveValues then casts
             ' Nothing, which gives the enum's zero value.
@@ -204,10 +206,12 @@ Public Class TimeLineSettingsForm
             Me.BottomTierScaleFont = CType(mTimeLine.BottomTier.Font.Clone, Font)
             Me.ItemsFont = CType(mTimeLine.Font.Clone, Font)
 
-            ' A value of zero or less leaves the control at 0, which means automatic. The control
-            ' keeps its default range of 0 to 100, so a larger length throws and is logged by the
-            ' Catch.
+            ' A value of zero or less leaves the control at 0, which means automatic. A length
+            ' above the control's maximum raises that maximum so the length is kept.
             If mTimeLine.MaximumLabelLength > 0 Then
+                If mTimeLine.MaximumLabelLength > Me.numericUpDown1.Maximum Then
+                    Me.numericUpDown1.Maximum = mTimeLine.MaximumLabelLength
+                End If
                 Me.numericUpDown1.Value = mTimeLine.MaximumLabelLength
             End If
 
@@ -221,6 +225,11 @@ Public Class TimeLineSettingsForm
 
         ' Modal call. It returns after OK or Cancel closes the form.
         Me.ShowDialog()
+
+        ReleaseFont(mTopTierScaleFont)
+        ReleaseFont(mMiddleTierScaleFont)
+        ReleaseFont(mBottomTierScaleFont)
+        ReleaseFont(mItemsFont)
     End Sub
 
     ''' <summary>
@@ -242,10 +251,10 @@ Public Class TimeLineSettingsForm
             mTimeLine.ShowLabel = chkShowLabel.Checked
             mTimeLine.ShowItemsDurationBar = chkShowDuration.Checked
 
-            mTimeLine.TopTier.Font = Me.TopTierScaleFont
-            mTimeLine.MiddleTier.Font = Me.MiddleTierScaleFont
-            mTimeLine.BottomTier.Font = Me.BottomTierScaleFont
-            mTimeLine.Font = Me.ItemsFont
+            mTimeLine.TopTier.Font = CType(Me.TopTierScaleFont.Clone, Font)
+            mTimeLine.MiddleTier.Font = CType(Me.MiddleTierScaleFont.Clone, Font)
+            mTimeLine.BottomTier.Font = CType(Me.BottomTierScaleFont.Clone, Font)
+            mTimeLine.Font = CType(Me.ItemsFont.Clone, Font)
 
             ' 0 (automatic) is stored as -1. For example, 0 is saved as -1 and 40 is saved as 40.
             If numericUpDown1.Value > 0 Then
@@ -321,6 +330,13 @@ Public Class TimeLineSettingsForm
         Catch ex As Exception
             LogError.Write(ex, "ChangeTextBox")
         End Try
+    End Sub
+
+    Private Sub ReleaseFont(ByRef font As Font)
+        If font IsNot Nothing Then
+            font.Dispose()
+            font = Nothing
+        End If
     End Sub
 
 #End Region

@@ -24,6 +24,10 @@ Public Class TimeLineSettingsForm
     ''' blocks in ShowSettingForm and SaveValues.
     ''' </summary>
     Private Sub FillCombos()
+        Me.cboLabelBorderStyle.Items.Clear()
+        Me.cboFirstDay.Items.Clear()
+        Me.cboFirstWeek.Items.Clear()
+
         Me.cboLabelBorderStyle.Items.Add(Janus.Windows.TimeLine.ItemsLineStyle.None)
         Me.cboLabelBorderStyle.Items.Add(Janus.Windows.TimeLine.ItemsLineStyle.Flat)
         Me.cboLabelBorderStyle.Items.Add(Janus.Windows.TimeLine.ItemsLineStyle.Raised)
@@ -100,9 +104,7 @@ Public Class TimeLineSettingsForm
         mTimeLine = timeLine
         Try
 
-            If mTimeLine.ItemSizeMode = Janus.Windows.TimeLine.ItemSizeMode.StartupSize Then
-                Me.chkLabelLonger.Checked = True
-            End If
+            Me.chkLabelLonger.Checked = (mTimeLine.ItemSizeMode = Janus.Windows.TimeLine.ItemSizeMode.StartupSize)
             cboLabelBorderStyle.SelectedItem = mTimeLine.ItemsLineStyle
             ' WorkWeek is a flag set. Each day is checked if its bit is present.
             chkMonday.Checked = (mTimeLine.WorkWeek And Janus.Windows.TimeLine.DayOfWeek.Monday) <> 0
@@ -137,8 +139,9 @@ Public Class TimeLineSettingsForm
             Me.BottomTierScaleFont = mTimeLine.BottomTier.Font.Clone
             Me.ItemsFont = mTimeLine.Font.Clone
             ' Zero or less leaves the box at its default. The label beside it shows that 0 means
-            ' automatic.
+            ' automatic. A length above the box's maximum raises that maximum.
             If mTimeLine.MaximumLabelLength > 0 Then
+                If mTimeLine.MaximumLabelLength > numericUpDown1.Maximum Then numericUpDown1.Maximum = mTimeLine.MaximumLabelLength
                 numericUpDown1.Value = mTimeLine.MaximumLabelLength
             End If
         Catch ex As Exception
@@ -148,6 +151,10 @@ Public Class TimeLineSettingsForm
         ' Settings.
         tabControl1.SelectedTab = tabGeneralSettings
         Me.ShowDialog()
+        ReleaseFont(mTopTierScaleFont)
+        ReleaseFont(mMiddleTierScaleFont)
+        ReleaseFont(mBottomTierScaleFont)
+        ReleaseFont(mItemsFont)
     End Sub
 
 
@@ -166,10 +173,10 @@ Public Class TimeLineSettingsForm
             mTimeLine.ShowLabel = chkShowLabel.Checked
 
             mTimeLine.ShowItemsDurationBar = chkShowDuration.Checked
-            mTimeLine.TopTier.Font = TopTierScaleFont
-            mTimeLine.MiddleTier.Font = MiddleTierScaleFont
-            mTimeLine.BottomTier.Font = BottomTierScaleFont
-            mTimeLine.Font = ItemsFont
+            mTimeLine.TopTier.Font = TopTierScaleFont.Clone
+            mTimeLine.MiddleTier.Font = MiddleTierScaleFont.Clone
+            mTimeLine.BottomTier.Font = BottomTierScaleFont.Clone
+            mTimeLine.Font = ItemsFont.Clone
             ' A box value of 0 is stored as -1.
             If numericUpDown1.Value > 0 Then
                 mTimeLine.MaximumLabelLength = CInt(numericUpDown1.Value)
@@ -221,6 +228,13 @@ Public Class TimeLineSettingsForm
             Utilities.LogError.Write(ex, "ChangeTextBox")
 
         End Try
+    End Sub
+
+    Private Sub ReleaseFont(ByRef font As Drawing.Font)
+        If font IsNot Nothing Then
+            font.Dispose()
+            font = Nothing
+        End If
     End Sub
 
     Private Sub btnTopTierFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTopTierFont.Click
