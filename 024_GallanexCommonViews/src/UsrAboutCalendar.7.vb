@@ -536,10 +536,14 @@ Partial Public Class usrAboutCalendar
 
     Private Sub uiBtnAutoTimerMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Steps the interval by one position; the label follows through ValueChanged.
-        uitbarTimerInterval.Value -= 1
+        If uitbarTimerInterval.Value > uitbarTimerInterval.Minimum Then
+            uitbarTimerInterval.Value -= 1
+        End If
     End Sub
     Private Sub uiBtnAutoTimerPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        uitbarTimerInterval.Value += 1
+        If uitbarTimerInterval.Value < uitbarTimerInterval.Maximum Then
+            uitbarTimerInterval.Value += 1
+        End If
     End Sub
 
     Private Sub uitbarTimerInterval_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uitbarTimerInterval.ValueChanged
