@@ -229,6 +229,8 @@ Partial Public Class UsrViewCalendar
                     If ACT.IsCleared = True Then
                         If UnClearActivity(HostApplication, ACT) = DialogResult.Yes Then
                             CancelEventOccured = True
+                        Else
+                            e.Cancel = True
                         End If
                     Else
                         If ACT.IsLoggedUserOrganizer Then
@@ -304,6 +306,7 @@ Partial Public Class UsrViewCalendar
             AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "Schedules_AppointmentChanging")
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
@@ -345,7 +348,7 @@ Partial Public Class UsrViewCalendar
                     End If
 
                     ' A cleared activity isn't moved: the editor opens and the drag is cancelled.
-                    If ACT.IsCleared = True Then
+                    If ACT IsNot Nothing AndAlso ACT.IsCleared = True Then
                         Cursor.Current = Cursors.WaitCursor
 
                         Dim CursorStyle As EditStyle = GetEditStyle(odsTypesEditForms, ACT.TypeName)

@@ -183,6 +183,8 @@ Partial Public Class UsrViewCalendar
                 If a.IsCleared Then
                     If Gallanex.Common.Classes.Activities.UnClearActivity(a) = Windows.Forms.DialogResult.Yes Then
                         AllowChange = True
+                    Else
+                        e.Cancel = True
                     End If
 
                 ElseIf a.IsLoggedUserOrganizer Then
@@ -247,10 +249,11 @@ Partial Public Class UsrViewCalendar
                 End If
 
             End If
-            AddHostAppplicationHandlers()
 
         Catch ex As Exception
             LogError.Write(ex, "Schedule1_AppointmentChanging")
+        Finally
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
@@ -308,7 +311,7 @@ Partial Public Class UsrViewCalendar
                 ' Dragging a cleared activity opens its editor instead and cancels the move. The
                 ' editor style follows the same rules as double-click: simple in embedded modes,
                 ' and Ctrl+Alt overrides.
-                If a.IsCleared Then
+                If a IsNot Nothing AndAlso a.IsCleared Then
                     Dim a1 As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, a.TypeName)
                     If EntityViewMode = GallanexEnumorators.EntityViewMode.SubEntityListMode Or EntityViewMode = GallanexEnumorators.EntityViewMode.EmbeddedGrid Then a1 = Gallanex.Common.Classes.Activities.EditStyle.Simple
                     If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then a1 = Gallanex.Common.Classes.Activities.EditStyle.AsActivityFramework

@@ -182,7 +182,7 @@ Partial Public Class UsrViewCalendar
             ' appointment never writes to the activity.
             If e.PropertyChanged = Janus.Windows.Schedule.AppointmentChange.IsSelected Then Exit Sub
             ' Host handlers stay detached while this handler writes the activity. They are
-            ' added back at the end of the Try block.
+            ' added back at the end of the Try block, or in the Catch.
             RemoveHostAppplicationHandlers()
             ' Contact dates, external calendar events and custom entries are never changed
             ' from the calendar. Cancelling keeps the schedule from showing a change that is
@@ -212,6 +212,8 @@ Partial Public Class UsrViewCalendar
                     Dim r As DialogResult = Classes.Activities.UnClearActivity(Me.HostApplication, Activity)
                     If r = Windows.Forms.DialogResult.Yes Then
                         ChangeAllowed = True
+                    Else
+                        e.Cancel = True
                     End If
                 ElseIf Activity.IsLoggedUserOrganizer Then
                     ChangeAllowed = True
@@ -287,6 +289,7 @@ Partial Public Class UsrViewCalendar
             AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "Schedule1_AppointmentChanging")
+            AddHostAppplicationHandlers()
         End Try
     End Sub
 
@@ -333,7 +336,7 @@ Partial Public Class UsrViewCalendar
 
                 ' A cleared activity is not dragged. It is opened in its editor instead, and
                 ' the drag is cancelled.
-                If Activity.IsCleared Then
+                If Activity IsNot Nothing AndAlso Activity.IsCleared Then
                     Cursor.Current = Cursors.WaitCursor
                     Dim EditStyle As Classes.Activities.EditStyle = Classes.Activities.GetEditStyle(odsTypesEditForms, Activity.TypeName)
                     If EntityViewMode = EntityViewMode.InteractionsByActivityDateTime Or EntityViewMode = EntityViewMode.InteractionsByActivityDate Then
