@@ -49,7 +49,7 @@ Partial Public Class UsrViewCalendar
                         End If
 
                         'Cleared activity prompt replaces drag and drop
-                        If activity.IsCleared Then
+                        If activity IsNot Nothing AndAlso activity.IsCleared Then
                             ' A cleared activity must be un-cleared first; any answer but Yes
                             ' refuses the drop.
                             If Gallanex.Common.Classes.Activities.UnClearActivity(activity) <> DialogResult.Yes Then
@@ -382,7 +382,7 @@ Partial Public Class UsrViewCalendar
             ' Every selected appointment moves to the dropped-on day, not just the one being
             ' dragged.
             For Each appointment In Schedule1.SelectedAppointments
-                activity = appointment.Tag
+                activity = TryCast(appointment.Tag, Activity)
                 If Not activity Is Nothing Then
                     Gallanex.Common.Classes.Activities.UpdateActivityOccurDate(activity, newDate)
                 End If
@@ -425,11 +425,12 @@ Partial Public Class UsrViewCalendar
                     Dim Sunday As Date
 
                     AnyDate = calendar1.GetDateAt()
+                    If AnyDate.DayOfWeek = System.DayOfWeek.Sunday Then AnyDate = AnyDate.AddDays(-1)
 
                     ' DayOfWeek counts Sunday as 0, so subtracting it lands on the Sunday on or
                     ' before the date, and adding 1 gives Monday. A Wednesday (3) goes back 3 days
-                    ' to Sunday, then forward to Monday. A click on a Sunday (0) selects the week
-                    ' that starts the next day.
+                    ' to Sunday, then forward to Monday. A click on a Sunday is first moved back
+                    ' one day so that the week ending on that Sunday is selected.
                     Monday = AnyDate.AddDays(-(AnyDate.DayOfWeek)).AddDays(1)
                     Tuesday = AnyDate.AddDays(-(AnyDate.DayOfWeek)).AddDays(2)
                     Wednesday = AnyDate.AddDays(-(AnyDate.DayOfWeek)).AddDays(3)
