@@ -44,9 +44,7 @@ Partial Public Class UsrViewCalendar
                 If CType(sender, Schedule).SelectedDays.Start.Date.AddDays(1) = CType(sender, Schedule).SelectedDays.End.Date Then
                 End If
 
-                ' Creating is only allowed when both the double-click and drag preferences are
-                ' exactly "TRUE".
-                If OkayToAdd And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                If OkayToAdd Then
                     Dim CursorStyle As EditStyle
 
                     'determine resource (for assigned to)

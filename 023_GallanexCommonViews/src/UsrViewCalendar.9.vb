@@ -205,8 +205,6 @@ Partial Public Class UsrViewCalendar
             Case Janus.Windows.TimeLine.TimeLineArea.Background
                 Try
                     Dim DragDropFired As Boolean = False 'unclear for now
-                    ' A new activity is created only when both MouseDoubleClick and MouseDrag
-                    ' preferences are the exact string "TRUE".
                     If PreferencesCVP.GetValue("Schedule.MouseDoubleClick") = "TRUE" Then
                         AddCurrentUserToLastUsedList(HostApplication, 0, HostFramework)
 
@@ -221,10 +219,10 @@ Partial Public Class UsrViewCalendar
                             DefaultActivityType = True
                         End If
 
-                        If DefaultActivityType = True And Not DoubleClickDialog And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                        If DefaultActivityType = True And Not DoubleClickDialog Then
                             Select Case PreferencesCVP.GetValue("Calendar.MultipleColumns")
                                 Case "USER"
-                                    If Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+                                    If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
                                         cdg = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
                                     Else
                                         ' With no owner row the new activity is organized for the
@@ -234,7 +232,7 @@ Partial Public Class UsrViewCalendar
 
                                 Case "RESOURCE"
                                 Case "TYPE"
-                                    If Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+                                    If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
                                         ActivityType = HostFramework.Activities.GetActivityType(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
                                     End If
                                 Case "PRIORITYNAME"

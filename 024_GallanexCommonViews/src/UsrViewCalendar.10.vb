@@ -42,9 +42,7 @@ Partial Public Class UsrViewCalendar
                     If CType(sender, Schedule).SelectedDays.Start.Date.AddDays(1) = CType(sender, Schedule).SelectedDays.End.Date Then
                     End If
 
-                    ' A new activity is created only when both the double-click and the drag
-                    ' preferences are exactly "TRUE". Any other value does nothing.
-                    If CreateNew And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                    If CreateNew Then
                         Select Case PreferencesCVP.GetValue("Calendar.MultipleColumns")
                             Case "USER"
                                 If (Not CType(sender, Schedule).CurrentOwner Is Nothing) Then

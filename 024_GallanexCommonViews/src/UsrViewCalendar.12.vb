@@ -27,11 +27,11 @@ Partial Public Class UsrViewCalendar
                     Dim EditActivityOK As Boolean = True
 
                     Dim MultipleColumns As String
-                    If EditActivityOK And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                    If EditActivityOK Then
                         MultipleColumns = PreferencesCVP.GetValue("Calendar.MultipleColumns")
                         Select Case MultipleColumns
                             Case "USER"
-                                If CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing = False Then
+                                If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing = False Then
                                     ' In USER columns the owner Key must be a GUID string.
                                     ' Otherwise New Guid throws and the catch below logs it.
                                     calDeleGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
@@ -43,7 +43,7 @@ Partial Public Class UsrViewCalendar
                             Case "TYPE"
                                 ' In TYPE columns the owner's Text is used as the activity type
                                 ' name.
-                                If CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing = False Then ActTypeDefault = HostFramework.Activities.GetActivityType(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
+                                If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing = False Then ActTypeDefault = HostFramework.Activities.GetActivityType(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
                             Case "PRIORITYNAME"
                         End Select
                         If ActTypeDefault Is Nothing Then ActTypeDefault = HostFramework.Activities.GetActivityType(1)
@@ -140,7 +140,7 @@ Partial Public Class UsrViewCalendar
         Try
             RefreshCalendar()
         Catch ex As Exception
-
+            LogError.Write(ex, "schedule1_DatesChanged")
         End Try
     End Sub
 

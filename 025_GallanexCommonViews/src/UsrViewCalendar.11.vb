@@ -234,14 +234,12 @@ Partial Public Class UsrViewCalendar
       If DirectCast(sender, Janus.Windows.TimeLine.TimeLine).SelectedRange.Start.Date.AddDays(1) = DirectCast(sender, Janus.Windows.TimeLine.TimeLine).SelectedRange.End.Date Then
       End If
 
-      ' Resources is always True here, so creation needs both Schedule.MouseDoubleClick and
-      ' Schedule.MouseDrag set to "TRUE".
-      If Resources And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+      If Resources Then
 
        Dim xRule As String = PreferencesCVP.GetValue("Calendar.MultipleColumns")
        Select Case xRule
         Case "USER"
-         If Not DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+         If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
           ' In USER mode the column owner key is an accessor Guid string.
           defaultOrganizer = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
          Else
@@ -249,7 +247,7 @@ Partial Public Class UsrViewCalendar
          End If
         Case "RESOURCE"
         Case "TYPE"
-         If Not DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+         If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
           defaultType = HostFramework.Activities.GetActivityType(DirectCast(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
          End If
         Case "PRIORITYNAME"

@@ -49,7 +49,7 @@ Partial Public Class UsrViewCalendar
                 If CType(sender, Janus.Windows.Schedule.Schedule).SelectedDays.Start.Date.AddDays(1) = CType(sender, Janus.Windows.Schedule.Schedule).SelectedDays.End.Date Then
                 End If
 
-                If DateSelected And PreferencesCVP.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                If DateSelected Then
                     Select Case PreferencesCVP.GetValue("Calendar.MultipleColumns")
                         Case "USER"
                             If CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner IsNot Nothing Then
