@@ -366,16 +366,16 @@ Partial Public Class UsrViewCalendar
     Private Sub GridEX_DateRange_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
 
-            Select Case GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key
+            Select Case GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.toupper
                 Case "TODAY"
                     GoToToday()
-                Case "DAY"
+                Case "DAY", "DAY VIEW"
                     setScheduleMode(ScheduleMode.DayView, False)
-                Case "WORKWEEK"
+                Case "WORKWEEK", "WORK WEEK VIEW"
                     setScheduleMode(ScheduleMode.WorkWeek, False)
-                Case "WEEK"
+                Case "WEEK", "WEEK VIEW"
                     setScheduleMode(ScheduleMode.WeekView, False)
-                Case "MONTH"
+                Case "MONTH", "MONTH VIEW"
                     setScheduleMode(ScheduleMode.MonthView, False)
             End Select
         Catch ex As Exception
