@@ -166,7 +166,7 @@ Partial Public Class UsrViewCalendar
             BindDateColors()
 
         Catch ex As Exception
-
+            LogError.Write(ex, "BindColors")
         End Try
 
     End Sub
@@ -315,9 +315,6 @@ Partial Public Class UsrViewCalendar
                 Dim ScheduleFormatConditionDayView As ScheduleFormatCondition
                 Dim ScheduleFilterConditionDayView As ScheduleFilterCondition
                 Dim ConditionOperator As Janus.Windows.Schedule.ConditionOperator
-                ' VB keeps a Dim without an initializer across loop passes, so when a rule's
-                ' operator is 0 the operator from the previous enabled rule is reused; for the
-                ' first rule it stays at its default.
                 Dim ConditionOperatorDayView As Janus.Windows.Schedule.ConditionOperator
 
                 Try
@@ -330,6 +327,9 @@ Partial Public Class UsrViewCalendar
                         If gCondition.ConditionOperator <> 0 Then
                             ConditionOperator = gCondition.ConditionOperator
                             ConditionOperatorDayView = gCondition.ConditionOperator
+                        Else
+                            ConditionOperator = Janus.Windows.Schedule.ConditionOperator.Equal
+                            ConditionOperatorDayView = Janus.Windows.Schedule.ConditionOperator.Equal
                         End If
 
                         ' Rules without a column still colour the grid but are left out of both

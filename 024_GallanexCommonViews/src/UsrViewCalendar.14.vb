@@ -158,7 +158,7 @@ Partial Public Class UsrViewCalendar
             BindDateColors()
 
         Catch ex As Exception
-
+            LogError.Write(ex, "BindColors")
         End Try
 
     End Sub
@@ -272,6 +272,9 @@ Partial Public Class UsrViewCalendar
                 Exit Sub
             End If
 
+            Schedule1.FormatConditions.Clear()
+            ScheduleDayView.FormatConditions.Clear()
+
             For Each GridExFormatCondition As Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition In _
                             GridEXColorRules.DataSource
                 Try
@@ -289,6 +292,9 @@ Partial Public Class UsrViewCalendar
                             If GridExFormatCondition.ConditionOperator <> Janus.Windows.GridEX.ConditionOperator.Equal Then
                                 CFO = GridExFormatCondition.ConditionOperator
                                 CFO2 = GridExFormatCondition.ConditionOperator
+                            Else
+                                CFO = Janus.Windows.Schedule.ConditionOperator.Equal
+                                CFO2 = Janus.Windows.Schedule.ConditionOperator.Equal
                             End If
 
                             ' Each rule's field is found through its GridEX column DataMember. A

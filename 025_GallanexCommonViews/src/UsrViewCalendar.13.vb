@@ -192,7 +192,7 @@ Partial Public Class UsrViewCalendar
             BindDateColors()
 
         Catch ex As Exception
-
+            LogError.Write(ex, "BindColors")
         End Try
     End Sub
 
