@@ -52,9 +52,8 @@ Partial Public Class UsrViewCalendar
                         mnuSelectResourceSet.Commands.Clear()
                         For Each tempFile As FileInfo In files
                             Dim mnuTeam As New Janus.Windows.UI.CommandBars.UICommand(BaseTeamCommand)
-                            ' Replace removes every ".res" in the name, not only the extension.
-                            ' For example, "Rooms.res" shows as "Rooms".
-                            mnuTeam.Text = tempFile.Name.Replace(".res", "")
+                            ' The extension is dropped. For example, "Rooms.res" shows as "Rooms".
+                            mnuTeam.Text = Path.GetFileNameWithoutExtension(tempFile.Name)
                             ' The full path is kept in both Tag and TagString, so the clicked
                             ' command still knows which file it came from.
                             mnuTeam.TagString = tempFile.FullName

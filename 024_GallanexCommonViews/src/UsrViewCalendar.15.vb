@@ -89,7 +89,7 @@ Partial Public Class UsrViewCalendar
                     Dim mItem As New UICommand(BaseTeamCommand)
 
                     ' ASSIGN MENU ITEM TEXT
-                    mItem.Text = filesResources.Name.Replace(".res", "")
+                    mItem.Text = Path.GetFileNameWithoutExtension(filesResources.Name)
 
                     ' ASSIGN MENU ITEM Tag(Path)
                     mItem.TagString = filesResources.FullName

@@ -44,9 +44,8 @@ Partial Public Class UsrViewCalendar
                 ' Cloned from BaseTeamCommand so the new item shares its settings. A fresh handler
                 ' is attached to each new command, and old commands are dropped with the Clear.
                 NewCmd = New UICommand(BaseTeamCommand)
-                ' Every ".res" in the name is removed, not just the extension, e.g. "Sales.res"
-                ' becomes "Sales".
-                NewCmd.Text = aFile.Name.Replace(".res", "")
+                ' The extension is dropped, e.g. "Sales.res" becomes "Sales".
+                NewCmd.Text = Path.GetFileNameWithoutExtension(aFile.Name)
                 ' The full path is kept in both Tag and TagString, so the click handler can locate
                 ' the file from either.
                 NewCmd.TagString = aFile.FullName

@@ -54,7 +54,7 @@ Public Class frmResourceSets
             For Each SetResource In SetResources
                 ' Value keeps the full file name, which Edit, Delete and Duplicate use to build
                 ' paths. Name is the name shown without the extension.
-                ListBox1.Items.Add(New Utilities.Objects.ObjectNamed(SetResource.Name, SetResource.Name.Replace(".res", "")))
+                ListBox1.Items.Add(New Utilities.Objects.ObjectNamed(SetResource.Name, Path.GetFileNameWithoutExtension(SetResource.Name)))
             Next
 
             ListBox1.DisplayMember = "Name"
@@ -132,7 +132,7 @@ Public Class frmResourceSets
         appointmentEditForm = New frmResourceSetBuilder(HostApplication, HostFramework, PreferencesCVP.PreferenceFolderShared, False)
         ' Reached only with a selected item, either through the enabled button or the guarded
         ' double-click.
-        appointmentEditForm.txtSetName.Text = ListBox1.SelectedItem.value.ToString.Replace(".res", "")
+        appointmentEditForm.txtSetName.Text = Path.GetFileNameWithoutExtension(ListBox1.SelectedItem.value.ToString)
 
         Resources = New Rules
         Resources = Classes.Activities.LoadCalendarResourcesFromXML(HostFramework, PreferencesCVP.PreferenceFolderShared + ListBox1.SelectedItem.value)
@@ -183,7 +183,7 @@ Public Class frmResourceSets
     Private Sub uiBtnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnDelete.Click
         Try
             ' Button2 makes No the default, so pressing Enter does not delete.
-            If MessageBox.Show("Are you sure you want to delete " + ListBox1.SelectedItem.value.ToString.Replace(".res", "") + "?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("Are you sure you want to delete " + Path.GetFileNameWithoutExtension(ListBox1.SelectedItem.value.ToString) + "?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                 Dim fileNamePath As String
                 Dim PreferenceFolder As String
                 PreferenceFolder = String.Empty
