@@ -259,10 +259,13 @@ Partial Public Class UsrViewCalendar
                 UsrViewCalendar.Timeline1.TimeFormat = Janus.Windows.TimeLine.TimeFormat.Hours12
             End If
 
-            ' The preference string is converted implicitly to an integer. An empty or non-numeric
-            ' value throws, so the remaining settings in this block are not applied. A value of 0
-            ' hides the all-day area, and any other number shows it.
-            UsrViewCalendar.Schedule1.MaxAllDayRows = PreferencesCVP.GetValue("Schedule.MaxAllDayRows")
+            ' The preference string, when stored, is converted implicitly to an integer. A
+            ' non-numeric value throws, so the remaining settings in this block are not applied.
+            ' An empty value leaves the current row count. A value of 0 hides the all-day area,
+            ' and any other number shows it.
+            If PreferencesCVP.GetValue("Schedule.MaxAllDayRows") <> String.Empty Then
+                UsrViewCalendar.Schedule1.MaxAllDayRows = PreferencesCVP.GetValue("Schedule.MaxAllDayRows")
+            End If
             If UsrViewCalendar.Schedule1.MaxAllDayRows = 0 Then
                 UsrViewCalendar.Schedule1.ShowAllDayArea = False
             Else

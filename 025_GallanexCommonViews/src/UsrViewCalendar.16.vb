@@ -225,8 +225,11 @@ Partial Public Class UsrViewCalendar
                 UsrViewCalendar.ScheduleDayView.TimeFormat = Janus.Windows.Schedule.TimeFormat.TwelveHours
             End If
 
-            ' A row count of 0 also hides the all-day area. Any other count shows it.
-            Schedule1.MaxAllDayRows = PreferencesCVP.GetValue("Schedule.MaxAllDayRows")
+            ' A row count of 0 also hides the all-day area. Any other count shows it. An empty
+            ' value leaves the current row count.
+            If PreferencesCVP.GetValue("Schedule.MaxAllDayRows") <> String.Empty Then
+                Schedule1.MaxAllDayRows = PreferencesCVP.GetValue("Schedule.MaxAllDayRows")
+            End If
             If UsrViewCalendar.Schedule1.MaxAllDayRows = 0 Then
                 UsrViewCalendar.Schedule1.ShowAllDayArea = False
             Else
