@@ -61,6 +61,8 @@ Partial Public Class UsrViewCalendar
             mnuViewMode.CommandStyle = CommandStyle.Default
             mnuQuery1.CommandStyle = CommandStyle.Default
             mnuDocuments1.CommandStyle = CommandStyle.Default
+            mnuQuery.CommandStyle = CommandStyle.Default
+            mnuDocuments.CommandStyle = CommandStyle.Default
             mnuColor2.CommandStyle = CommandStyle.Default
 
             w = CType(sender, Janus.Windows.UI.CommandBars.UICommandBar).Width

@@ -72,6 +72,8 @@ Partial Public Class UsrViewCalendar
 			Me.mnuViewMode.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
 			Me.mnuQuery1.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
 			Me.mnuDocuments1.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
+			Me.mnuQuery.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
+			Me.mnuDocuments.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
 			Me.mnuColor2.CommandStyle = Janus.Windows.UI.CommandBars.CommandStyle.Default
 			Dim ControlWidth As Integer = CType(sender, Janus.Windows.UI.CommandBars.UICommandBar).Width
 
