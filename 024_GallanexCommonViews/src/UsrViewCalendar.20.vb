@@ -106,12 +106,14 @@ Partial Public Class UsrViewCalendar
                 End If
                 RefreshCalendar()
             Case Me.mnuOpenSeries.Key
-                ' This reads SelectedAppointments(0) directly, so an appointment must already
-                ' be selected. The calendar is reloaded after the dialog closes so series
+                ' This reads SelectedAppointments(0), so the dialog opens only when an
+                ' appointment is selected. The calendar is reloaded after the dialog closes so series
                 ' changes appear.
-                Dim ats As New frmActivitySeries(HostApplication, HostFramework, Schedule.SelectedAppointments(0).Tag, Me, PreferencesCVP)
-                ats.ShowDialog()
-                RefreshCalendar()
+                If Schedule.SelectedAppointments.Count > 0 Then
+                    Dim ats As New frmActivitySeries(HostApplication, HostFramework, Schedule.SelectedAppointments(0).Tag, Me, PreferencesCVP)
+                    ats.ShowDialog()
+                    RefreshCalendar()
+                End If
             Case Me.mnuSetDayColor.Key
                 ' The colour applies to the first day of the selected range.
                 SetDateColor(Schedule.SelectedDays.Start)

@@ -115,9 +115,11 @@ Partial Public Class UsrViewCalendar
             Case Me.mnuOpenSeries.Key
                 ' The dialog is modal, so the refresh after it runs only once the dialog has
                 ' closed and picks up any changes made there.
-                Dim frm As frmActivitySeries = New frmActivitySeries(CType(HostApplication, ActApplication), Me.HostFramework, ScheduleView.SelectedAppointments(0).Tag, Me, PreferencesCVP)
-                frm.ShowDialog()
-                Me.RefreshCalendar()
+                If ScheduleView.SelectedAppointments.Count > 0 Then
+                    Dim frm As frmActivitySeries = New frmActivitySeries(CType(HostApplication, ActApplication), Me.HostFramework, ScheduleView.SelectedAppointments(0).Tag, Me, PreferencesCVP)
+                    frm.ShowDialog()
+                    Me.RefreshCalendar()
+                End If
 
             Case Me.mnuSetDayColor.Key
                 ' The colour is applied to the first day of the selection only.
