@@ -106,6 +106,8 @@ Partial Public Class UsrViewCalendar
 
             Else
                 mnuSetDayColor.Enabled = InheritableBoolean.False
+                mnuColorCurrent.Visible = InheritableBoolean.True
+                mnuColorCurrent1.Visible = InheritableBoolean.True
 
                 Dim tmpActivity As Activity
 
@@ -162,10 +164,10 @@ Partial Public Class UsrViewCalendar
 
             End If
 
-            ' The picker is reset to white on every popup so that a colour picked earlier is not
+            ' Both pickers are reset to white on every popup so that a colour picked earlier is not
             ' shown as the current one.
             Dim s As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent.GetUIColorPicker
-            Dim t As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent.GetUIColorPicker
+            Dim t As Janus.Windows.EditControls.UIColorPicker = mnuColorCurrent1.GetUIColorPicker
 
             s.SelectedColor = System.Drawing.Color.White
             t.SelectedColor = System.Drawing.Color.White
