@@ -211,7 +211,7 @@ Partial Public Class UsrViewCalendar
 
             ' The picker lists contacts by last name, then first name.
             sortCriteria = New Act.Shared.Collections.SortCriteria() {New Act.Shared.Collections.SortCriteria(idxname, ComponentModel.ListSortDirection.Ascending), New Act.Shared.Collections.SortCriteria(idxfname, ComponentModel.ListSortDirection.Ascending)}
-            Dim dialog As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), contactlist)
+            Using dialog As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), contactlist)
             dialog.SelectedContactRequired = True
             dialog.Text = "Select " & Preferences.GetValue("ACT.Entity.Contact.Text")
 
@@ -263,6 +263,7 @@ Partial Public Class UsrViewCalendar
                     RefreshCalendar()
                 End If
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
         End Try
@@ -278,7 +279,7 @@ Partial Public Class UsrViewCalendar
             ' appointment's current companies preselect the picker.
             Dim selectedCompanies As CompanyList = Schedule1.SelectedAppointments.Item(0).Tag.GetCompanies()
 
-            Dim frm As New frmSelectGroupCompany(HostFramework, "Companies")
+            Using frm As New frmSelectGroupCompany(HostFramework, "Companies")
             frm.SelectedCompanies = selectedCompanies
             frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
             Dim cb As New ComboBox
@@ -339,6 +340,7 @@ Partial Public Class UsrViewCalendar
                     RefreshCalendar()
                 End If
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToCompanies")

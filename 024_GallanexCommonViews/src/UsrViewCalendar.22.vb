@@ -360,7 +360,7 @@ Partial Public Class UsrViewCalendar
       Dim sort1 As Act.Shared.Collections.SortCriteria() = {New Act.Shared.Collections.SortCriteria(colLastName, ListSortDirection.Ascending), _
                                                             New Act.Shared.Collections.SortCriteria(colFristName, ListSortDirection.Ascending)}
 
-      Dim SelectContactDialog As New ContactPickerDialog(Me.HostApplication, Me.HostFramework.Contacts.GetContacts(sort1), selectedContacts)
+      Using SelectContactDialog As New ContactPickerDialog(Me.HostApplication, Me.HostFramework.Contacts.GetContacts(sort1), selectedContacts)
 
       ' Set up the dialog.
       SelectContactDialog.SelectedContactRequired = True
@@ -432,6 +432,7 @@ Partial Public Class UsrViewCalendar
         Cursor.Current = cursor1
         Me.RefreshCalendar()
       End If
+      End Using
     Catch ex As Exception
       LogError.Write(ex, "AttachToContacts")
     End Try
@@ -455,7 +456,7 @@ Partial Public Class UsrViewCalendar
       Dim selectedCompanies As CompanyList = Schedule1.SelectedAppointments(0).Tag.GetCompanies
 
       '' Create an instance of the form.
-      Dim frmcompanySelection As New frmSelectGroupCompany(HostFramework, "Companies")
+      Using frmcompanySelection As New frmSelectGroupCompany(HostFramework, "Companies")
       '' Set the SelectedCompanies property to the companies of the appointment.
       frmcompanySelection.SelectedCompanies = selectedCompanies
       frmcompanySelection.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
@@ -535,6 +536,7 @@ Partial Public Class UsrViewCalendar
         Cursor.Current = preCursor
         Me.RefreshCalendar()
       End If
+      End Using
     Catch ex As Exception
       LogError.Write(ex, "AttachToCompanies")
     End Try

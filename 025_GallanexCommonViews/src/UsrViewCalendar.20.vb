@@ -254,7 +254,7 @@ Partial Public Class UsrViewCalendar
                 Dim firstName As ContactFieldDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FIRSTNAME", True)
                 ' Contacts in the picker are sorted by last name and then by first name.
                 Dim sortList As SortCriteria() = New SortCriteria() {New SortCriteria(lastName, ListSortDirection.Ascending), New SortCriteria(firstName, ListSortDirection.Ascending)}
-                Dim pickerDialog As ContactPickerDialog = New ContactPickerDialog(CType(HostApplication, ActApplication), HostFramework.Contacts.GetContacts(sortList), selectedContacts)
+                Using pickerDialog As ContactPickerDialog = New ContactPickerDialog(CType(HostApplication, ActApplication), HostFramework.Contacts.GetContacts(sortList), selectedContacts)
                 ' The picker is set to require a contact, and the count is still checked again
                 ' after OK.
                 pickerDialog.SelectedContactRequired = True
@@ -315,6 +315,7 @@ Partial Public Class UsrViewCalendar
                         RefreshCalendar()
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
@@ -332,7 +333,7 @@ Partial Public Class UsrViewCalendar
                 ' tag must already expose GetCompanies. If it does not, the exception is logged
                 ' and no dialog opens.
                 Dim selectedCompanies As CompanyList = CType(Me.Schedule1.SelectedAppointments(0).Tag.GetCompanies, CompanyList)
-                Dim frmSelectContactGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, "Companies")
+                Using frmSelectContactGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, "Companies")
                 frmSelectContactGroupCompany.SelectedCompanies = selectedCompanies
                 frmSelectContactGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
 
@@ -391,6 +392,7 @@ Partial Public Class UsrViewCalendar
                         RefreshCalendar()
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "AttachToCompanies")
