@@ -175,9 +175,10 @@ Partial Public Class UsrViewCalendar
 				Dim oCompanies As CompanyList = item.GetCompanies()
 				Dim oGroups As GroupList = item.GetGroups()
 
-				' The first activity contact is the merge contact, so the activity needs at least
-				' one contact. An exception here ends the merge for all remaining appointments.
-				oContactMerge = Gallanex.Common.Classes.Activities.GetCurrentContact(HostFramework, item.ActivityContacts(0).Key.ToString, False)
+				' The first activity contact, if any, is the merge contact.
+				If item.ActivityContacts.Count > 0 Then
+					oContactMerge = Gallanex.Common.Classes.Activities.GetCurrentContact(HostFramework, item.ActivityContacts(0).Key.ToString, False)
+				End If
 
 				' Only the first company and first group are merged.
 				If oCompanies.Count > 0 Then
@@ -192,11 +193,14 @@ Partial Public Class UsrViewCalendar
 				' The dialog is modal, so appointments are merged one at a time in selection
 				' order.
 				oImpactDetailDialog.ShowDialog()
+				oImpactDetailDialog.Dispose()
 			Next
 
 			If Not oProgressBar Is Nothing Then oProgressBar.Close()
 			System.Windows.Forms.Cursor.Current = cursor
 		Catch ex As Exception
+			If Not oProgressBar Is Nothing Then oProgressBar.Close()
+			If Not cursor Is Nothing Then System.Windows.Forms.Cursor.Current = cursor
 			LogError.Write(ex, "MergeDocument")
 		End Try
 	End Sub
