@@ -196,6 +196,7 @@ Partial Public Class UsrViewCalendar
                 ' below are not fed back into this view's activity handlers.
                 ' ActivityUpdateComplete calls this method.
                 Me.RemoveHostAppplicationHandlers()
+                Try
 
                 For Each objActivity As Activity In objActivityList
                     ' Instances already at None are skipped, which avoids needless updates.
@@ -204,7 +205,9 @@ Partial Public Class UsrViewCalendar
                         objActivity.Update()
                     End If
                 Next
-                Me.AddHostAppplicationHandlers()
+                Finally
+                    Me.AddHostAppplicationHandlers()
+                End Try
 
             End If
         Catch ex As Exception
