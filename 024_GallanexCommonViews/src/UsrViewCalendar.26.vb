@@ -81,6 +81,7 @@ Partial Public Class UsrViewCalendar
 
             ShowSuperToolTip = True
         Catch ex As Exception
+            ShowSuperToolTip = True
             LogError.Write(ex, "EditActivity")
         End Try
     End Sub
