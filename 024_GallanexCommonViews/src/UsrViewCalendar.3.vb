@@ -336,6 +336,7 @@ Partial Public Class UsrViewCalendar
             Try
                 setViewMode(ViewMode.Schedule)
             Catch exViewMode As Exception
+                LogError.Write(exViewMode, "UsrViewCalendar:New:setViewMode")
             End Try
 
             ' With a host, the logon handler runs at once to load preferences, bind selectors
