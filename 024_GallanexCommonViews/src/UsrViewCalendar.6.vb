@@ -188,7 +188,7 @@ Partial Public Class UsrViewCalendar
             s.SetValue("EntityManagerName", EntityManagerName)
             i.SetValue("EntityManagerName", EntityManagerName)
             s.Key = Entity.ID.ToString
-            i.Key = Entity.ID.ToString
+            If setting <> "USER" Then i.Key = Entity.ID.ToString
 
         Catch ex As Exception
             LogError.Write(ex, "AddSubEntityToSchedule")
