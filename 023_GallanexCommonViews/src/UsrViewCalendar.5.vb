@@ -296,8 +296,8 @@ Partial Public Class UsrViewCalendar
                 sb = CType(Classes.ACTAPPFunctions.FindControl("statusBar", HostApplication), StatusBar)
                 If Not sb Is Nothing Then
                     ' Panels(1) is the second panel. A missing status bar or too few panels are
-                    ' silently ignored.
-                    sb.Panels(1).Text = Schedule1.Appointments.Count.ToString() & " activities in I-Calendar"
+                    ' silently ignored. Only items in the visible range count.
+                    sb.Panels(1).Text = Schedule1.Appointments.Cast(Of ScheduleAppointment)().Count(Function(a) a.EndTime >= VisibleStartDate And a.StartTime <= VisibleEndDate).ToString() & " activities in I-Calendar"
                 End If
             End If
         Catch

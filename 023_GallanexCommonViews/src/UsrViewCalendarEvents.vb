@@ -139,7 +139,7 @@ Inherits System.Windows.Forms.UserControl
                         End If
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "AddActivityToSchedule:Text")
 
                     End Try
 

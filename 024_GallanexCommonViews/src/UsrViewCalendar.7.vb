@@ -183,6 +183,7 @@ Partial Public Class UsrViewCalendar
                         End If
 
                     Catch ex As Exception
+                        LogError.Write(ex, "AddActivityToSchedule:Text")
                     End Try
 
                     If Schedule1.View = ScheduleView.Timeline And lEachFieldOnItsOwnLine = True Then
@@ -244,6 +245,7 @@ Partial Public Class UsrViewCalendar
                     '' Owner ''
 
                     Dim OwnerReturn As Boolean = True
+                    Dim AddResourceClones As Boolean = False
 
                     ' Month and Timeline views use owner columns only when
                     ' "Calendar.MultipleColumns.Monthly" is TRUE. Other views always do.
@@ -312,32 +314,13 @@ Partial Public Class UsrViewCalendar
                                             NewAppointment.Owner = CurrentActivity.Resources.Item(0).Name.ToString
                                             NewDayAppointment.Owner = CurrentActivity.Resources.Item(0).Name.ToString
                                             NewTimelineAppointment.Key = CurrentActivity.Resources.Item(0).Name.ToString
-                                            Dim X As Integer = 0
-                                            Dim r As Act.Framework.ActivityResources.ActivityResource
                                             ' Index 0 is skipped because the first resource
                                             ' already owns the main item. With resources A, B
                                             ' and C, the main item goes under A and clones go
-                                            ' under B and C. The clones are added at once to
+                                            ' under B and C. The clones are added further down to
                                             ' Schedule1 and Timeline1, but not to the day view,
                                             ' whatever AppointmentIsOK is.
-                                            For Each r In CurrentActivity.Resources
-                                                '' skip if 1st
-                                                If X <> 0 Then
-                                                    ' Values set further down on NewAppointment
-                                                    ' (colour-rule fields, icons, isCleared) are set
-                                                    ' after this clone is taken.
-                                                    Dim newschedluleapp As Janus.Windows.Schedule.ScheduleAppointment = NewAppointment.Clone
-                                                    newschedluleapp.Owner = CurrentActivity.Resources.Item(X).Name.ToString
-                                                    Schedule1.Appointments.Add(newschedluleapp)
-
-
-                                                    ''timeline ''
-                                                    Dim NewTimelineItem As TimeLineItem = NewTimelineAppointment.Clone
-                                                    NewTimelineItem.Key = CurrentActivity.Resources.Item(X).Name.ToString
-                                                    Timeline1.Items.Add(NewTimelineItem)
-                                                End If
-                                                X = X + 1
-                                            Next
+                                            AddResourceClones = True
                                         End If
                                 End Select
 
@@ -541,6 +524,29 @@ Partial Public Class UsrViewCalendar
 
                     End If
 
+                    If AddResourceClones Then
+                        Dim X As Integer = 0
+                        Dim r As Act.Framework.ActivityResources.ActivityResource
+                        For Each r In CurrentActivity.Resources
+                            '' skip if 1st
+                            If X <> 0 Then
+                                ' Values set above on NewAppointment
+                                ' (colour-rule fields, icons, isCleared) are already set
+                                ' when this clone is taken.
+                                Dim newschedluleapp As Janus.Windows.Schedule.ScheduleAppointment = NewAppointment.Clone
+                                newschedluleapp.Owner = CurrentActivity.Resources.Item(X).Name.ToString
+                                Schedule1.Appointments.Add(newschedluleapp)
+
+
+                                ''timeline ''
+                                Dim NewTimelineItem As TimeLineItem = NewTimelineAppointment.Clone
+                                NewTimelineItem.Key = CurrentActivity.Resources.Item(X).Name.ToString
+                                Timeline1.Items.Add(NewTimelineItem)
+                            End If
+                            X = X + 1
+                        Next
+                    End If
+
                 Else
                     ' An activity outside the visible range still gets a bare appointment in
                     ' Schedule1 only. It is tagged with the activity and has no text, owner or
@@ -680,10 +686,9 @@ Partial Public Class UsrViewCalendar
                 lStatusBar = CType(Classes.ACTAPPFunctions.FindControl("statusBar", HostApplication), StatusBar)
 
                 If Not lStatusBar Is Nothing Then
-                    ' This counts the items in Schedule1, which include resource clones and
-                    ' out-of-range entries, so it can exceed the number of distinct
-                    ' activities.
-                    Dim ScheduledAppointmentCount As Integer = Me.Schedule1.Appointments.Count ' We know how many Appointments we have on screen.
+                    ' This counts the items in Schedule1 within the visible range, taking
+                    ' resource clones of the same activity and start only once.
+                    Dim ScheduledAppointmentCount As Integer = Me.Schedule1.Appointments.Cast(Of ScheduleAppointment)().Where(Function(a) a.EndTime >= VisibleStartDate And a.StartTime <= VisibleEndDate).Select(Function(a) New With {Key .Tag = a.Tag, Key .Start = a.StartTime}).Distinct().Count() ' We know how many Appointments we have on screen.
                     ' The count goes in the host status bar's second panel. Any failure leaves
                     ' the status bar unchanged.
                     lStatusBar.Panels(1).Text = ScheduledAppointmentCount.ToString & " activities in Impact - Calendar View Plus"

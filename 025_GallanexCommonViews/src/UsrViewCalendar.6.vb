@@ -178,7 +178,7 @@ Partial Public Class UsrViewCalendar
 
                         End If
                     Catch ex As Exception
-
+                        Gallanex.Common.Utilities.LogError.Write(ex, "AddActivityToSchedule:Text")
                     End Try
                     ' The check uses Schedule1's view. In the month view with each field on its
                     ' own line, the day-view appointment also gets no description and no [P] or
@@ -256,6 +256,7 @@ Partial Public Class UsrViewCalendar
                     ' Calendar.MultipleColumns.Monthly is "TRUE"; every other view always uses
                     ' them. The timeline item is not changed when owners are disabled.
                     Dim lAppointmentOwnerEnabled As Boolean = True
+                    Dim AddResourceClones As Boolean = False
                     ' In the month calendar its showing double impact - so just showing users activities not resources
                     If Schedule1.View = Janus.Windows.Schedule.ScheduleView.WorkWeek Or Schedule1.View = Janus.Windows.Schedule.ScheduleView.MonthCalendar Then
 
@@ -341,44 +342,8 @@ Partial Public Class UsrViewCalendar
                                             CurrentTimelineItem.Key = CurrentActivity.Resources(0).Name.ToString
                                             CurrentTimelineItem.SetValue("ACTIVITY Resources", CurrentActivity.Resources(0).Name.ToString)
 
-                                            'Set the loop counter to zero for Number of Appointments
-                                            Dim loop_counter As Integer = 0
-
-                                            ' LOOP THROUGH THE RESOURCES - ignore 1st item as you have already added it to the list
-                                            For Each myresources As ActivityResource In CurrentActivity.Resources
-
-                                                ' loop_counter runs alongside the For Each and
-                                                ' indexes Resources directly, so index 0 is skipped
-                                                ' because it is already the owner. With three
-                                                ' resources, copies are made for indexes 1 and 2.
-                                                If loop_counter <> 0 Then
-
-                                                    Dim NewScheduleAppointment As Janus.Windows.Schedule.ScheduleAppointment
-                                                    ' The extra resource copies are made at this point.
-                                                    ' The later SetValue calls for color rules,
-                                                    ' AssociatedWith, ScheduledWith, ScheduledFor and
-                                                    ' icons target CurrentAppointment,
-                                                    ' CurrentAppointmentDAY and CurrentTimelineItem, not
-                                                    ' these clones. Moving this loop changes what the
-                                                    ' copies carry. Copies go to Schedule1 and the
-                                                    ' timeline only, so the day view shows just the
-                                                    ' first resource.
-                                                    NewScheduleAppointment = CurrentAppointment.Clone 'as prevents it going to the same reference
-                                                    NewScheduleAppointment.Owner = CurrentActivity.Resources(loop_counter).Name.ToString
-                                                    Schedule1.Appointments.Add(NewScheduleAppointment)
-
-                                                    'and the other for the Timeline
-                                                    Dim NewTimelimeItem As Janus.Windows.TimeLine.TimeLineItem
-                                                    NewTimelimeItem = CurrentTimelineItem.Clone
-                                                    NewTimelimeItem.Key = CurrentActivity.Resources(loop_counter).Name.ToString
-                                                    If Not Timeline Is Nothing Then
-                                                        Timeline.Items.Add(NewTimelimeItem)
-                                                    End If
-
-                                                End If
-
-                                                loop_counter += 1
-                                            Next
+                                            ' The copies for the other resources are added once every value below is set.
+                                            AddResourceClones = True
                                         End If
                                 End Select
                             ' TYPE mode also replaces the timeline Key, here with the type name.
@@ -661,6 +626,42 @@ Partial Public Class UsrViewCalendar
                                 CurrentTimelineItem.SetValue("ico_ProjectTotals", True)
                             End If
                         End If
+                    End If
+
+                    If AddResourceClones Then
+                        'Set the loop counter to zero for Number of Appointments
+                        Dim loop_counter As Integer = 0
+
+                        ' LOOP THROUGH THE RESOURCES - ignore 1st item as you have already added it to the list
+                        For Each myresources As ActivityResource In CurrentActivity.Resources
+
+                            ' loop_counter runs alongside the For Each and
+                            ' indexes Resources directly, so index 0 is skipped
+                            ' because it is already the owner. With three
+                            ' resources, copies are made for indexes 1 and 2.
+                            If loop_counter <> 0 Then
+
+                                Dim NewScheduleAppointment As Janus.Windows.Schedule.ScheduleAppointment
+                                ' The copies carry the colour-rule values, icons and
+                                ' cleared flag set above. Copies go to Schedule1 and
+                                ' the timeline only, so the day view shows just the
+                                ' first resource.
+                                NewScheduleAppointment = CurrentAppointment.Clone 'as prevents it going to the same reference
+                                NewScheduleAppointment.Owner = CurrentActivity.Resources(loop_counter).Name.ToString
+                                Schedule1.Appointments.Add(NewScheduleAppointment)
+
+                                'and the other for the Timeline
+                                Dim NewTimelimeItem As Janus.Windows.TimeLine.TimeLineItem
+                                NewTimelimeItem = CurrentTimelineItem.Clone
+                                NewTimelimeItem.Key = CurrentActivity.Resources(loop_counter).Name.ToString
+                                If Not Timeline Is Nothing Then
+                                    Timeline.Items.Add(NewTimelimeItem)
+                                End If
+
+                            End If
+
+                            loop_counter += 1
+                        Next
                     End If
                 Else
 

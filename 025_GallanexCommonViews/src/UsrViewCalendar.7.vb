@@ -109,8 +109,9 @@ Partial Public Class UsrViewCalendar
                 sb2 = ACTAPPFunctions.FindControl("statusBar", HostApplication)
                 If Not sb2 Is Nothing Then
                     ' Panels(1) is the second panel. Any failure here, including a missing panel,
-                    ' is silently ignored.
-                    sb2.Panels(1).Text = Schedule1.Appointments.Count.ToString & " activities in Impact - Calendar View Plus"
+                    ' is silently ignored. Only items in the visible range count, and the copies
+                    ' of one activity for its other resources count once.
+                    sb2.Panels(1).Text = Schedule1.Appointments.Cast(Of ScheduleAppointment)().Where(Function(a) a.EndTime >= VisibleStartDate And a.StartTime <= VisibleEndDate).Select(Function(a) New With {Key .Tag = a.Tag, Key .Start = a.StartTime}).Distinct().Count().ToString & " activities in Impact - Calendar View Plus"
                 End If
             End If
         Catch
