@@ -407,7 +407,7 @@ Partial Public Class UsrViewCalendar
                                 ' The "ACTIVITY " and "CONTACT " prefixes are removed and the
                                 ' label is cut only when it is longer than lFieldLabelLength. For
                                 ' example, "ACTIVITY Resources" with length 4 gives "RESO: ".
-                                sLabel = GridEXVisibleColumn.DataMember.Replace("ACTIVITY ", "").ToUpper
+                                sLabel = GridEXVisibleColumn.DataMember.ToUpper.Replace("ACTIVITY ", "")
                                 sLabel = sLabel.Replace("CONTACT ", "").ToUpper
                                 If sLabel.Length > lFieldLabelLength Then sLabel = sLabel.Substring(0, lFieldLabelLength)
                                 AppointmentText += IIf(lFieldLabel, sLabel & ": ", "").ToString & mCurrentColumnValue & IIf(lEachFieldOnItsOwnLine, vbCrLf, sDividerCharacter).ToString

@@ -71,10 +71,10 @@ Partial Public Class UsrViewCalendar
                                     sFldValue = Activity.Regarding
                                 End If
                             End If
-                            ' lFieldLabelLength must not exceed the DataMember length. Otherwise
-                            ' Substring throws and the catch returns an empty string. Example:
+                            ' The label is clipped to lFieldLabelLength, or kept whole when the
+                            ' DataMember is shorter. Example:
                             ' "Regarding" with length 3 gives "REG: ".
-                            sText += IIf(lFieldLabel, cAppt.DataMember.ToUpper.Substring(0, lFieldLabelLength) + ": ", "") + sFldValue + _
+                            sText += IIf(lFieldLabel, cAppt.DataMember.ToUpper.Substring(0, System.Math.Min(lFieldLabelLength, cAppt.DataMember.Length)) + ": ", "") + sFldValue + _
                                     IIf(lEachFieldOnItsOwnLine, vbCrLf, sDividerCharacter)
                         End If
                     Else
@@ -132,10 +132,9 @@ Partial Public Class UsrViewCalendar
                             If lCompressBlankFields = True And sFldValue = String.Empty Then
                             Else
                                 Dim sFieldHeading As String = String.Empty
-                                ' The first Replace runs before ToUpper, so only an upper-case
-                                ' "ACTIVITY " prefix is stripped. "CONTACT " is matched after
-                                ' upper-casing.
-                                sFieldHeading = cAppt.DataMember.Replace("ACTIVITY ", "").ToUpper
+                                ' Both Replace calls run after ToUpper, so the "ACTIVITY " and
+                                ' "CONTACT " prefixes are stripped in any case.
+                                sFieldHeading = cAppt.DataMember.ToUpper.Replace("ACTIVITY ", "")
                                 sFieldHeading = sFieldHeading.Replace("CONTACT ", "").ToUpper
                                 ' Headings are clipped only when longer than the limit, so short
                                 ' names never throw. Example: "CONTACT COMPANY" with length 4

@@ -251,11 +251,10 @@ Partial Public Class UsrViewCalendar
 
                         Else
                             Dim FieldTag As String = String.Empty
-                            ' The ACTIVITY prefix is removed case-sensitively before uppercasing,
-                            ' so only an already upper-case prefix goes. CONTACT is removed after
-                            ' uppercasing. With "Contact Phone" and length 3, the label becomes
+                            ' The ACTIVITY and CONTACT prefixes are removed after uppercasing, so they
+                            ' go in any case. With "Contact Phone" and length 3, the label becomes
                             ' "PHO".
-                            FieldTag = GCField.DataMember.Replace("ACTIVITY ", "").ToUpper
+                            FieldTag = GCField.DataMember.ToUpper.Replace("ACTIVITY ", "")
                             FieldTag = FieldTag.Replace("CONTACT ", "").ToUpper
                             ' A negative label length keeps the whole tag. A tag shorter than the
                             ' length is also kept whole.
