@@ -105,9 +105,10 @@ Partial Public Class UsrViewOpportunityList
             End If
 
         Catch ex As Exception
-            ' Every failure in this method, including a missing Excel, is reported with this
-            ' message.
-            System.Windows.Forms.MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", Windows.Forms.MessageBoxButtons.OK)
+            LogError.Write(ex, "ExportToExcel")
+            ' Every failure in this method, including a missing Excel, is logged and shown ahead
+            ' of this message.
+            System.Windows.Forms.MessageBox.Show(ex.Message & vbCr & vbCr & "Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", Windows.Forms.MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -257,6 +258,7 @@ Partial Public Class UsrViewOpportunityList
             ' Each opportunity is saved as soon as its changes are set. If one fails, those before
             ' it stay updated, the rest are untouched, and the list is not refreshed.
             For Each oSelectedItem In Me.usrGridExOpps.GridEX_Opps.SelectedItems
+                If oSelectedItem.RowType <> Janus.Windows.GridEX.RowType.Record Then Continue For
                 Opportunity = Gallanex.Common.Classes.Opportunities.GetOpportunityByGuid(Me.HostFramework, oSelectedItem.GetRow().DataRow.Item("OpportunityID"))
 
                 ' Only fields the user ticked in the dialog are overwritten; all others keep their
@@ -312,6 +314,7 @@ Partial Public Class UsrViewOpportunityList
     End Sub
 
     Friend Sub OpenDialogPrint(ByVal CreateTypeDefault As Integer)
+        Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
         Try
 
             If Not Me.usrGridExOpps.GridEX_Opps.SelectedItems.Count = 0 Then
@@ -326,7 +329,6 @@ Partial Public Class UsrViewOpportunityList
                     Me.oProgressBar.Refresh()
                 End If
 
-                Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 Dim iMax As Integer = Me.usrGridExOpps.GridEX_Opps.SelectedItems.Count
                 Dim iCount As Integer = 0
@@ -357,7 +359,7 @@ Partial Public Class UsrViewOpportunityList
                         ' Cancelling it skips printing that opportunity only; the remaining
                         ' selections still print.
                         If PreferencesOLP.GetValue("SeriesSwitch.Documents") = "TRUE" Then
-                            Dim oForm As New frmNextNumber(Me.HostApplication, Me.HostFramework, Me.CurrentOpportunity, Me.PreferencesOLP)
+                            Dim oForm As New frmNextNumber(Me.HostApplication, Me.HostFramework, Opportunity, Me.PreferencesOLP)
                             If oForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                 cName = oForm.SelectedNumber
                                 Dim oFieldDescriptor As MutableEntityFieldDescriptor = Nothing
@@ -407,7 +409,12 @@ Partial Public Class UsrViewOpportunityList
             End If
 
         Catch ex As Exception
-            LogError.Write(ex, "MergeDocument") : Exit Sub
+            LogError.Write(ex, "MergeDocument")
+            If Not Me.oProgressBar Is Nothing Then
+                Me.oProgressBar.Close()
+            End If
+            System.Windows.Forms.Cursor.Current = oCursor
+            Exit Sub
         End Try
     End Sub
 

@@ -473,9 +473,10 @@ Partial Public Class UsrViewTaskList
             End If
 
         Catch ex As Exception
-            ' Every exception in the outer Try lands here with this same message, including a
-            ' failure to start Excel or to open the file.
-            MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+            LogError.Write(ex, "mnuExport2Excel_Click")
+            ' Every exception in the outer Try is logged and shown ahead of this message,
+            ' including a failure to start Excel or to open the file.
+            MessageBox.Show(ex.Message & vbCr & vbCr & "Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
 
         End Try
 
