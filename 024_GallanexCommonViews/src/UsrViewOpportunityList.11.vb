@@ -326,11 +326,13 @@ Partial Public Class UsrViewOpportunityList
 
     Public Sub LoadXMLFile_OpportunityID(ByVal TableName As String)
         Try
-            ' Without a host application the fixed rules are not loaded, and the table keeps
-            ' whatever rows it already held.
+            ' Outside Lite builds, without a host application the fixed rules are not loaded, and
+            ' the table keeps whatever rows it already held.
+#If Not CONFIG = "Lite" Then
             If HostApplication Is Nothing Then
                 Exit Sub
             End If
+#End If
             If TableName = "" Then
                 Exit Sub
             End If
