@@ -237,7 +237,7 @@ Partial Public Class UsrViewOpportunityList
                 ' two products named "Widget" give one rule.
                 For Each oDataRow As DataRow In Me.oDSOpportunityProductList.Tables("Rules").Rows
                     If ProductFilterField.ToUpper = "ItemNumber".ToUpper Then
-                        If oDataRow("KEY").ToString = oProduct.ItemNumber.ToString Then
+                        If oDataRow("KEY").ToString = CStr(oProduct.ItemNumber) Then
                             bItemExists = True
                             Exit For
                         End If
@@ -280,7 +280,7 @@ Partial Public Class UsrViewOpportunityList
                     Dim oDataRow1 As DataRow = Me.oDSOpportunityProductList.Tables("Rules").Rows(i)
                     For Each oProduct As Act.Framework.Opportunities.Product In HostFramework.Products.GetProducts(Nothing)
                         If ProductFilterField.ToUpper = "ItemNumber".ToUpper Then
-                            If oDataRow1("KEY").ToString = oProduct.ItemNumber.ToString Then
+                            If oDataRow1("KEY").ToString = CStr(oProduct.ItemNumber) Then
                                 bItemExists = True
                                 Exit For
                             End If
@@ -318,9 +318,8 @@ Partial Public Class UsrViewOpportunityList
 #Region " STATUS SHEET CONTROLS "
     Public Sub GridEX_Status_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXStatus.MouseDown
         If e.Button = MouseButtons.Right Then
-            ' The hit test uses the opportunity grid, not the status grid, with the same
-            ' coordinates.
-            Dim oHT As Janus.Windows.GridEX.GridArea = Me.usrGridExOpps.GridEX_Opps.HitTest(e.X, e.Y)
+            ' The hit test uses the status grid with the same coordinates.
+            Dim oHT As Janus.Windows.GridEX.GridArea = Me.GridEXStatus.HitTest(e.X, e.Y)
             If oHT = CType(14, Janus.Windows.GridEX.GridArea) OrElse oHT = CType(4, Janus.Windows.GridEX.GridArea) Then
                 Exit Sub
             End If
@@ -525,7 +524,7 @@ Partial Public Class UsrViewOpportunityList
 
     Public Sub GridEX_DateRange_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEXDateRange.MouseDown
         If e.Button = MouseButtons.Right Then
-            Dim oHT As Janus.Windows.GridEX.GridArea = Me.usrGridExOpps.GridEX_Opps.HitTest(e.X, e.Y)
+            Dim oHT As Janus.Windows.GridEX.GridArea = Me.GridEXDateRange.HitTest(e.X, e.Y)
             If oHT = CType(14, Janus.Windows.GridEX.GridArea) OrElse oHT = CType(4, Janus.Windows.GridEX.GridArea) Then
                 Exit Sub
             End If
