@@ -34,7 +34,8 @@ Partial Public Class UsrViewOpportunityList
             Gallanex.Common.GridEx.GridExFunctions.GridExSaveLayouts(Me.PreferencesOLP.AppLayoutFolder & PreferencesOLP.xmlFileNameCurrentLayout(Me.EntityViewMode.ToString), Me.usrGridExOpps.GridEX_Opps)
             Return True
         Catch ex As Exception
-            ' Any failure while saving is reported only through the False result.
+            ' Any failure while saving is logged and reported through the False result.
+            LogError.Write(ex, "OpportunityListPlus:SavePreferences")
             Return False
         End Try
 
@@ -262,7 +263,7 @@ Partial Public Class UsrViewOpportunityList
             ContactsByEvents = contactLookup.GetContacts(Nothing)
 
         Catch ex As Exception
-            LogError.Write(ex, "GetEvents - " + Me.GridEXDateRange.SelectedItems(0).GetRow().DataRow.key)
+            LogError.Write(ex, "GetEvents")
         End Try
 
         ' This returns Nothing when any step above failed.
