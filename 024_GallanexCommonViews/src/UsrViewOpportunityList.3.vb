@@ -144,8 +144,8 @@ Partial Public Class UsrViewOpportunityList
 
             ElseIf (key = "Next Month") Then
 
-                cStartDate = DateTime.Today.AddDays(0 - DateTime.Today.Day).AddMonths(1).AddDays(1)
-                cEndDate = DateTime.Today.AddDays(0 - DateTime.Today.Day).AddMonths(2).AddDays(1) - New TimeSpan(1)
+                cStartDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(1)
+                cEndDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(2) - New TimeSpan(1)
 
             ElseIf (key = "Next Quarter") Then
                 ' Adding one quarter moves three months ahead, so from the fourth quarter

@@ -73,7 +73,7 @@ Partial Public Class SQL
           DateRangeStart = FirstDayInQuarter(Now.Date) : DateRangeEnd = LastDayInQuarter(Now.Date)
         Case "Current Year" : DateRangeStart = New Date(Now.Year, 1, 1) : DateRangeEnd = New Date(Now.Year + 1, 1, 1)
         Case "Next Week" : DateRangeStart = Today.AddDays(-Today.DayOfWeek).AddDays(7) : DateRangeEnd = Today.AddDays(-Today.DayOfWeek).AddDays(14).AddSeconds(-1)
-        Case "Next Month" : DateRangeStart = System.DateTime.Today.AddDays(-System.DateTime.Today.Day).AddMonths(1).AddDays(1) : DateRangeEnd = System.DateTime.Today.AddDays(-System.DateTime.Today.Day).AddMonths(2).AddDays(1).Subtract(New TimeSpan(1))
+        Case "Next Month" : DateRangeStart = New Date(Now.Year, Now.Month, 1).AddMonths(1) : DateRangeEnd = New Date(Now.Year, Now.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
         Case "Next Quarter"
           ' In November NextQuarter is 4, so the range runs from January 1 to March 31 of the next
           ' year, because AddMonths carries into the year.
