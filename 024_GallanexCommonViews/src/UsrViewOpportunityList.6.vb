@@ -193,11 +193,12 @@ Partial Public Class UsrViewOpportunityList
             ' Preferences are saved first so the settings dialog works on the current state. They
             ' are reloaded, and the list refreshed, only when the dialog returns OK.
             SavePreferences()
-            Dim oAbout As New Gallanex.Common.Views.frmSettingsOpportunityList(Me.HostApplication, Me.HostFramework, Nothing, GallanexEnumorators.ProductMode.Opportunity, GallanexEnumorators.ApplicationMode.DetailView, String.Empty, String.Empty, GallanexEnumorators.PluginMode.None, Me.PreferencesOLP)
+            Using oAbout As New Gallanex.Common.Views.frmSettingsOpportunityList(Me.HostApplication, Me.HostFramework, Nothing, GallanexEnumorators.ProductMode.Opportunity, GallanexEnumorators.ApplicationMode.DetailView, String.Empty, String.Empty, GallanexEnumorators.PluginMode.None, Me.PreferencesOLP)
             If oAbout.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 LoadPreferences()
                 Me.RefreshOpportunityListPlus()
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
         End Try
@@ -210,7 +211,7 @@ Partial Public Class UsrViewOpportunityList
 
     Public Sub OpenFilters()
         Try
-            Dim oFilter As New Gallanex.Common.Views.frmSelectMultiplesOLP(Me.HostApplication, Me.HostFramework, Me, Me.PreferencesOLP)
+            Using oFilter As New Gallanex.Common.Views.frmSelectMultiplesOLP(Me.HostApplication, Me.HostFramework, Me, Me.PreferencesOLP)
             oFilter.BindGridExArrays()
             oFilter.ShowDialog()
             ' When the dialog ends on the same date range row, the list is refreshed here
@@ -223,6 +224,7 @@ Partial Public Class UsrViewOpportunityList
                 Me.BindSelectors = True
                 Me.GridEXDateRange.Row = oFilter.GridEX_DateRange.Row
             End If
+            End Using
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "OpenFilters")
         End Try
@@ -276,7 +278,7 @@ Partial Public Class UsrViewOpportunityList
 
         Catch ex As Exception
             ' This goes through the same method, so the factory layout gets the same docking pass.
-            If System.IO.File.Exists(Me.PreferencesOLP.xmlFileNamePanelLayoutFactory) Then
+            If Not String.Equals(LayoutFileName, Me.PreferencesOLP.xmlFileNamePanelLayoutFactory, StringComparison.OrdinalIgnoreCase) AndAlso System.IO.File.Exists(Me.PreferencesOLP.xmlFileNamePanelLayoutFactory) Then
                 Me.PanelLoadLayouts(Me.PreferencesOLP.xmlFileNamePanelLayoutFactory, Me.UiPanelManager1)
             End If
         End Try
@@ -417,8 +419,12 @@ Partial Public Class UsrViewOpportunityList
             Dim I As Integer
             ' Columns are visited by display position. Matching is on the upper-cased DataMember,
             ' so source names match regardless of case.
-            For I = 0 To mGrid.RootTable.ChildTables(0).Columns.Count - 1
-                Dim gcol As GridEXColumn = mGrid.RootTable.ChildTables(0).Columns.GetColumnInPosition(I)
+            Dim oCols(mGrid.RootTable.ChildTables(0).Columns.Count - 1) As GridEXColumn
+            For I = 0 To oCols.Length - 1
+                oCols(I) = mGrid.RootTable.ChildTables(0).Columns.GetColumnInPosition(I)
+            Next I
+            For I = 0 To oCols.Length - 1
+                Dim gcol As GridEXColumn = oCols(I)
                 Dim sDataMember As String = gcol.DataMember.ToUpper()
                 Select Case sDataMember
                     ' CreateDate and EditDate are matched but left exactly as loaded. Any name not
