@@ -1162,7 +1162,7 @@ Partial Public Class UsrViewOpportunityList
         '
         'mnuSortAscending
         '
-        Me.mnuSortAscending.ImageIndex = 95
+        Me.mnuSortAscending.ImageIndex = 94
         Me.mnuSortAscending.Key = "mnuSortAscending"
         Me.mnuSortAscending.Name = "mnuSortAscending"
         Me.mnuSortAscending.Text = "Sort Ascending"
