@@ -418,12 +418,13 @@ Partial Public Class UsrViewOpportunityList
             If DeleteOpportunities(usrGridExOpps.GridEX_Opps) Then
                 usrGridExOpps.GridEX_Opps.Delete()
             End If
-            usrGridExOpps.GridEXAddHandlers()
-            Addhandlers()
 
 
         Catch ex As exception
             LogError.Write(ex, "mnuOpportunityDelete_Click")
+        Finally
+            usrGridExOpps.GridEXAddHandlers()
+            Addhandlers()
         End Try
     End Sub
 #End Region
