@@ -502,15 +502,12 @@ Partial Public Class UsrViewTaskList : Inherits UserControl
 
     ContextMenuColumns.Close()
     Application.DoEvents()
-    ' Auto-resize is switched off first so the widths set by AutoSizeColumns are kept.
+    ' Auto-resize is switched off first so the width set by AutoSize is kept.
     Me.usrGridEXActivities.GridExActivities.ColumnAutoResize = False
-    Me.usrGridEXActivities.GridExActivities.AutoSizeColumns()
+    Me.usrGridEXActivities.CurrentGridEXColumn.AutoSize()
 
   End Sub
 
-  ''' <summary>
-  ''' Best fit for all columns runs exactly the same steps as the single best fit.
-  ''' </summary>
   Private Sub mnuColumnsBestFitAll_Click(ByVal sender As Object, _
     ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuColumnsBestFitAll.Click
 

@@ -57,7 +57,7 @@ Partial Public Class UsrViewOpportunityList
         ' Auto-resize is switched off first so the best-fit widths are not stretched back to the
         ' grid's width.
         Me.usrGridExOpps.GridEX_Opps.ColumnAutoResize = False
-        Me.usrGridExOpps.GridEX_Opps.AutoSizeColumns()
+        Gallanex.Common.Views.usrGridExOpps.CurrentGridEXColumn.AutoSize()
     End Sub
     Private Sub mnuColumnsBestFitAll_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuColumnsBestFitAll.Click
         Me.ContextMenuColumns.Close()
@@ -105,13 +105,13 @@ Partial Public Class UsrViewOpportunityList
     Private Sub mnuColumnEditDetails_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuColumnEditDetails.Click
         Me.ContextMenuColumns.Close()
         System.Windows.Forms.Application.DoEvents()
-        Gallanex.Common.GridEx.GridExFunctions.GridExColumnEdit(Me.HostApplication, Me.HostFramework, Gallanex.Common.Classes.ACTData.ACTTableName.Contact, String.Empty, Gallanex.Common.Views.usrGridExOpps.CurrentGridEXColumn)
+        Gallanex.Common.GridEx.GridExFunctions.GridExColumnEdit(Me.HostApplication, Me.HostFramework, Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, String.Empty, Gallanex.Common.Views.usrGridExOpps.CurrentGridEXColumn)
     End Sub
 
     Private Sub mnuColumnsAddNew_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuColumnsAddNew.Click
         Me.ContextMenuColumns.Close()
         System.Windows.Forms.Application.DoEvents()
-        Gallanex.Common.GridEx.GridExFunctions.GridExColumnAdd(Me.HostApplication, Me.HostFramework, Gallanex.Common.Classes.ACTData.ACTTableName.Contact, Me.usrGridExOpps.GridEX_Opps, String.Empty)
+        Gallanex.Common.GridEx.GridExFunctions.GridExColumnAdd(Me.HostApplication, Me.HostFramework, Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, Me.usrGridExOpps.GridEX_Opps, String.Empty)
     End Sub
 
     Private Sub mnuColumnsDuplicate_Click(sender As Object, e As Janus.Windows.UI.CommandBars.CommandEventArgs)

@@ -389,7 +389,7 @@ Partial Public Class UsrViewTaskList
         ' Auto resize is turned off first so the content-based widths are not stretched back to
         ' the grid width.
         usrGridEXActivities.GridExActivities.ColumnAutoResize = False
-        usrGridEXActivities.GridExActivities.AutoSizeColumns()
+        usrGridEXActivities.CurrentGridEXColumn.AutoSize()
 
     End Sub
 

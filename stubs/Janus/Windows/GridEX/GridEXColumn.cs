@@ -90,6 +90,12 @@ namespace Janus.Windows.GridEX
 
         public int Width { get { return width; } set { width = value; Changed(); } }
 
+        /// <summary>Sizes the column to its contents.</summary>
+        public void AutoSize()
+        {
+            if (Table != null && Table.GridEX != null) Table.GridEX.AutoSizeColumn(this);
+        }
+
         public string HeaderToolTip { get; set; }
 
         public GridEX GridEX
