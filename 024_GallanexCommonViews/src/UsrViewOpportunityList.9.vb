@@ -73,7 +73,7 @@ frm_column:
                                 c.Tag = Cfd.TableName
 
                             Case FieldDataType.TypeComment
-                                c.EditType = Janus.Windows.GridEX.EditType.CalendarCombo
+                                c.EditType = Janus.Windows.GridEX.EditType.TextBox
                                 c.DataMember = Cfd.Name
                                 c.Tag = Cfd.TableName
                             Case FieldDataType.TypeCurrency
@@ -109,7 +109,7 @@ frm_column:
 
                             Case FieldDataType.TypeMemo
                                 c.ColumnType = Janus.Windows.GridEX.ColumnType.Text
-                                c.EditType = Janus.Windows.GridEX.EditType.CheckBox
+                                c.EditType = Janus.Windows.GridEX.EditType.TextBox
                                 c.DataMember = Cfd.Name
                                 c.Tag = Cfd.TableName
 
@@ -161,6 +161,7 @@ frm_column:
             ' Errors are logged and not rethrown. Columns handled before the failure keep their
             ' changes.
             LogError.Write(ex, "GetColumnChildFromDatabase")
+            If oProgressBar IsNot Nothing Then oProgressBar.Close()
         End Try
 
     End Sub
@@ -220,7 +221,7 @@ frm_column:
                                 xC.DataMember = Cfd.DisplayName
 
                             Case FieldDataType.TypeComment
-                                xC.EditType = Janus.Windows.GridEX.EditType.CalendarCombo
+                                xC.EditType = Janus.Windows.GridEX.EditType.TextBox
                                 xC.DataMember = Cfd.DisplayName
 
                             Case FieldDataType.TypeCurrency
@@ -250,7 +251,7 @@ frm_column:
 
                             Case FieldDataType.TypeMemo
                                 xC.ColumnType = Janus.Windows.GridEX.ColumnType.Text
-                                xC.EditType = Janus.Windows.GridEX.EditType.CheckBox
+                                xC.EditType = Janus.Windows.GridEX.EditType.TextBox
                                 xC.DataMember = Cfd.DisplayName
 
                             Case FieldDataType.TypeArray
@@ -296,6 +297,7 @@ frm_column:
         Catch ex As Exception
             ' The logged name differs from this method's name, so search logs under this label.
             LogError.Write(ex, "GetGridExColumnFromFieldDescriptors")
+            If oProgressBar IsNot Nothing Then oProgressBar.Close()
         End Try
 
     End Sub
