@@ -54,7 +54,7 @@ Partial Public Class UsrViewTaskList
             ' date is empty or unparseable. Both are logged and no dialog opens.
             If GridEXDateRange.SelectedItems(0).GetRow.DataRow.key = "Custom..." Then
 
-                Dim mCalendars As New frmDateRange(Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeEnd")))
+                Using mCalendars As New frmDateRange(Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeEnd")))
 
                 If mCalendars.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' The dates are read through the frmDateRange type, not the mCalendars
@@ -64,6 +64,7 @@ Partial Public Class UsrViewTaskList
                     PreferencesTLP.SetValue("CurrentDateRangeEnd", frmDateRange.Calendar2SelectedDate.ToShortDateString())
                     RefreshTaskListPlus()
                 End If
+                End Using
 
             End If
 

@@ -216,7 +216,7 @@ Partial Public Class UsrViewTaskList
       ' shown.
       If Me.GridEXDateRange.SelectedItems(0).GetRow.DataRow.key = "Custom..." Then
 
-        Dim FrmDateRange As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
+        Using FrmDateRange As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
         If FrmDateRange.ShowDialog() = Windows.Forms.DialogResult.OK Then
           ' Dates are stored as culture-dependent short date strings. They parse back correctly
           ' only under the same culture.
@@ -225,6 +225,7 @@ Partial Public Class UsrViewTaskList
           ' The list refreshes only on OK. Cancel keeps the previous range.
           Me.RefreshTaskListPlus()
         End If
+        End Using
 
       End If
 

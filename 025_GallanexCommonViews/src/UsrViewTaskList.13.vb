@@ -54,7 +54,7 @@ Partial Public Class UsrViewTaskList
             If GridEXDateRange.SelectedItems(0).GetRow.DataRow.key = "Custom..." Then
                 ' The dialog opens on the stored start and end. If either stored value is empty or
                 ' not a date, Date.Parse throws and no dialog is shown.
-                Dim frmDte As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
+                Using frmDte As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
                 If frmDte.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' The dates are stored as short date strings and read back with Date.Parse, so
                     ' both depend on the same culture settings.
@@ -62,6 +62,7 @@ Partial Public Class UsrViewTaskList
                     PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
                     RefreshTaskListPlus()
                 End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "GridEXDateRange_Click")
