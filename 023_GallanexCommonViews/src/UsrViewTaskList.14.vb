@@ -497,6 +497,7 @@ Partial Public Class UsrViewTaskList
                         PreferencesTLP.GetValue("ACT.Entity.Contact.Text") & ".",
                         "Gallanex.UI.Impact.TaskList.v12", MessageBoxButtons.OK,
                         MessageBoxIcon.Information)
+                    frmSelect.Dispose()
                     Exit Sub
                 End If
 
@@ -547,6 +548,7 @@ Partial Public Class UsrViewTaskList
                 ' The list is reloaded so the attached contacts show in the grid.
                 RefreshTaskListPlus()
             End If
+            frmSelect.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
         End Try
@@ -597,6 +599,7 @@ Partial Public Class UsrViewTaskList
                         PreferencesTLP.GetValue("ACT.Entity.Company.Text") & ".",
                         "Gallanex.UI.Impact.TaskList.v12", MessageBoxButtons.OK,
                         MessageBoxIcon.Information)
+                    myNewGroupSelect.Dispose()
                     Exit Sub
                 End If
 
@@ -649,6 +652,7 @@ Partial Public Class UsrViewTaskList
                 ' The list is reloaded so the new company links show in the grid.
                 RefreshTaskListPlus()
             End If
+            myNewGroupSelect.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "AttachToCompanies")
         End Try

@@ -559,9 +559,10 @@ Partial Public Class UsrViewTaskList
             Gallanex.Common.Classes.Activities.ChangeActivities(Me.HostApplication, Me.HostFramework, Me.usrGridEXActivities.GridExActivities, "PRIORITY")
             Me.SkipRefresh = False
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "MnuChangePriority_Click")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -575,9 +576,10 @@ Partial Public Class UsrViewTaskList
             Gallanex.Common.Classes.Activities.ChangeActivities(Me.HostApplication, Me.HostFramework, Me.usrGridEXActivities.GridExActivities, "TYPE")
             Me.SkipRefresh = False
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "mnuChangeType_Click")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -590,9 +592,10 @@ Partial Public Class UsrViewTaskList
             Gallanex.Common.Classes.Activities.ChangeActivities(Me.HostApplication, Me.HostFramework, Me.usrGridEXActivities.GridExActivities, "")
             Me.SkipRefresh = False
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "mnuChangeRegarding_Click")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -602,9 +605,10 @@ Partial Public Class UsrViewTaskList
             Gallanex.Common.Classes.Activities.ChangeActivities(Me.HostApplication, Me.HostFramework, Me.usrGridEXActivities.GridExActivities, "")
             Me.SkipRefresh = False
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "openReplace")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
     ''' <summary>
@@ -615,9 +619,10 @@ Partial Public Class UsrViewTaskList
             Me.HostFramework.Activities.SuspendNotification()
             Gallanex.Common.Classes.Activities.RescheduleActivities(Me.HostFramework, Me.usrGridEXActivities.GridExActivities)
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "mnuACT_Reschedule_Click")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
     ''' <summary>
@@ -630,9 +635,10 @@ Partial Public Class UsrViewTaskList
             Gallanex.Common.Classes.Activities.ReassignActivity(Me.HostFramework, Me.usrGridEXActivities.GridExActivities)
             Me.SkipRefresh = False
             RefreshTaskListPlus()
-            Me.HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             LogError.Write(ex, "mnuACT_ReAssignUser_Click")
+        Finally
+            Me.HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 

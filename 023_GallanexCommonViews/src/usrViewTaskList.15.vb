@@ -70,6 +70,7 @@ Partial Public Class UsrViewTaskList
             If Answer = DialogResult.OK Then
                 If oSelectEntity.SelectedGroups.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v12", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    oSelectEntity.Dispose()
                     Exit Sub
                 End If
                 ' A progress window only appears for six or more selected rows; smaller batches
@@ -113,7 +114,10 @@ Partial Public Class UsrViewTaskList
                 Cursor.Current = oldCursor
                 RefreshTaskListPlus()
             End If
+            oSelectEntity.Dispose()
         Catch ex As Exception
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = Cursors.Default
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToGroups")
         End Try
 
@@ -216,6 +220,7 @@ Partial Public Class UsrViewTaskList
                     ' An empty parent name stops the batch before any row is touched.
                     If frmSelect.GetSelectedParentEntityName = String.Empty Then
                         MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v12", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        frmSelect.Dispose()
                         Exit Sub
                     End If
 
@@ -277,6 +282,7 @@ Partial Public Class UsrViewTaskList
                     Cursor.Current = oldCursor
                     RefreshTaskListPlus()
             End Select
+            frmSelect.Dispose()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToParent")
         End Try

@@ -464,10 +464,11 @@ Partial Public Class UsrViewTaskList
 
             SkipRefresh = False
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "MnuChangePriority_Click")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -480,10 +481,11 @@ Partial Public Class UsrViewTaskList
 
             SkipRefresh = False
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "mnuChangeType_Click")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -497,10 +499,11 @@ Partial Public Class UsrViewTaskList
 
             SkipRefresh = False
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "mnuChangeRegarding_Click")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -515,10 +518,11 @@ Partial Public Class UsrViewTaskList
 
             SkipRefresh = False
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "openReplace")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -529,10 +533,11 @@ Partial Public Class UsrViewTaskList
             Activities.RescheduleActivities(HostFramework, usrGridEXActivities.GridExActivities)
 
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "mnuACT_Reschedule_Click")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
     Private Sub OpenReassign()            'no menu - private
@@ -542,10 +547,11 @@ Partial Public Class UsrViewTaskList
 
             SkipRefresh = False
             RefreshTaskListPlus()
-            HostFramework.Activities.ResumeNotification()
 
         Catch ex As Exception
             LogError.Write(ex, "mnuACT_ReAssignUser_Click")
+        Finally
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 

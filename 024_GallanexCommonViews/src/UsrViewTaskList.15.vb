@@ -72,6 +72,7 @@ Partial Public Class UsrViewTaskList
             If ocontactPicker.ShowDialog() = DialogResult.OK Then
                 If ocontactPicker.SelectedContacts.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.TaskList.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    ocontactPicker.Dispose()
                     Exit Sub
                 End If
 
@@ -144,7 +145,14 @@ Partial Public Class UsrViewTaskList
                 RefreshTaskListPlus()
 
             End If
+            ocontactPicker.Dispose()
         Catch ex As Exception
+            If UsrViewTaskList.oProgressBar Is Nothing = False Then
+                If UsrViewTaskList.oProgressBar.Visible = True Then
+                    UsrViewTaskList.oProgressBar.Close()
+                End If
+            End If
+            Cursor.Current = Cursors.Default
             LogError.Write(ex, "AttachToContacts")
         End Try
     End Sub
@@ -181,6 +189,7 @@ Partial Public Class UsrViewTaskList
             If ofrm.ShowDialog() = DialogResult.OK Then
                 If ofrm.SelectedCompanies.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.TaskList.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    ofrm.Dispose()
                     Exit Sub
                 End If
                 If usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
@@ -236,7 +245,10 @@ Partial Public Class UsrViewTaskList
                 RefreshTaskListPlus()
 
             End If
+            ofrm.Dispose()
         Catch ex As Exception
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = Cursors.Default
             ' Any failure in the routine is logged and swallowed, so the user sees no error
             ' dialog.
             LogError.Write(ex, "AttachToCompanies")
@@ -278,6 +290,7 @@ Partial Public Class UsrViewTaskList
                 ' null reference.
                 If ofrm.SelectedGroups Is Nothing OrElse ofrm.SelectedGroups.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    ofrm.Dispose()
                     Exit Sub
                 End If
 
@@ -336,7 +349,10 @@ Partial Public Class UsrViewTaskList
                 RefreshTaskListPlus()
 
             End If
+            ofrm.Dispose()
         Catch ex As Exception
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = Cursors.Default
             LogError.Write(ex, "AttachToGroups")
         End Try
 
@@ -462,6 +478,7 @@ Partial Public Class UsrViewTaskList
                     ' before touching any activity.
                     If ofrm.GetSelectedParentEntityName = String.Empty Then
                         MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        ofrm.Dispose()
                         Exit Sub
                     End If
                     If usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
@@ -549,6 +566,7 @@ Partial Public Class UsrViewTaskList
 
                     RefreshTaskListPlus()
             End Select
+            ofrm.Dispose()
 
         Catch ex As Exception
             ' Errors are logged under AttachToParent, not under the method name.

@@ -432,9 +432,10 @@ Partial Public Class UsrViewTaskList
          ' OpenReschedule.
          SkipRefresh = False
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "MnuChangePriority_Click")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 
@@ -444,9 +445,10 @@ Partial Public Class UsrViewTaskList
          ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "TYPE")
          SkipRefresh = False
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "mnuChangeType_Click")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 
@@ -458,9 +460,10 @@ Partial Public Class UsrViewTaskList
          ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "")
          SkipRefresh = False
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "mnuChangeRegarding_Click")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 
@@ -470,9 +473,10 @@ Partial Public Class UsrViewTaskList
          ChangeActivities(HostApplication, HostFramework, usrGridEXActivities.GridExActivities, "")
          SkipRefresh = False
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "openReplace")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 
@@ -483,9 +487,10 @@ Partial Public Class UsrViewTaskList
          ' refreshing.
          RescheduleActivities(HostFramework, usrGridEXActivities.GridExActivities)
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "mnuACT_Reschedule_Click")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 
@@ -495,9 +500,10 @@ Partial Public Class UsrViewTaskList
          ReassignActivity(HostFramework, UsrGridEXActivities.GridExActivities)
          SkipRefresh = False
          RefreshTaskListPlus()
-         HostFramework.Activities.ResumeNotification()
       Catch ex As Exception
          LogError.Write(ex, "mnuACT_ReAssignUser_Click")
+      Finally
+         HostFramework.Activities.ResumeNotification()
       End Try
    End Sub
 

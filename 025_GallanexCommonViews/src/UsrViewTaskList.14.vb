@@ -454,6 +454,7 @@ Partial Public Class UsrViewTaskList
                 ' Pressing OK with no contact chosen stops before any row is touched.
                 If frmSelectContacts.SelectedContacts.Count = 0 Then
                     MessageBox.Show("You must select at least one " & Me.PreferencesTLP.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.TaskList.v5", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+                    frmSelectContacts.Dispose()
                     Exit Sub
                 End If
 
@@ -510,6 +511,7 @@ Partial Public Class UsrViewTaskList
                 ' The list is refreshed so the grid reflects the new links.
                 RefreshTaskListPlus()
             End If
+            frmSelectContacts.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
@@ -547,6 +549,7 @@ Partial Public Class UsrViewTaskList
                 ' Pressing OK with no company chosen stops before any row is touched.
                 If frmSelectCompanies.SelectedCompanies.Count = 0 Then
                     MessageBox.Show("You must select at least one " & Me.PreferencesTLP.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.TaskList.v5", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+                    frmSelectCompanies.Dispose()
                     Exit Sub
                 End If
 
@@ -596,6 +599,7 @@ Partial Public Class UsrViewTaskList
                 Cursor.Current = oldCursor
                 RefreshTaskListPlus()
             End If
+            frmSelectCompanies.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToCompanies")

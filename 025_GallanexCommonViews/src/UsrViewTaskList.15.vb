@@ -59,6 +59,7 @@ Partial Public Class UsrViewTaskList
                 'Prevent Null.  
                 If FrmGroup.SelectedGroups.Count = 0 Then
                     MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    FrmGroup.Dispose()
                     Exit Sub
                 Else
                     ' The progress window only appears for more than five selected items; smaller
@@ -115,8 +116,11 @@ Partial Public Class UsrViewTaskList
                     Me.RefreshTaskListPlus()
                 End If
             End If
+            FrmGroup.Dispose()
 
         Catch ex As Exception
+            If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             LogError.Write(ex, "AttachToGroups")
         End Try
 
@@ -214,6 +218,7 @@ Partial Public Class UsrViewTaskList
                     'Do nothing, without a parent you cannot attach to Project.
                     If frmSelectEntity.GetSelectedParentEntityName() = String.Empty Then
                         MessageBox.Show("You must select at least one " & PreferencesTLP.GetValue("ACT.Entity.Group.Text") & ".", "Gallanex.UI.Impact.TaskList.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        frmSelectEntity.Dispose()
                         Exit Sub
                     Else
                         If usrGridEXActivities.GridExActivities.SelectedItems.Count > 5 Then
@@ -277,6 +282,7 @@ Partial Public Class UsrViewTaskList
                     System.Windows.Forms.Cursor.Current = CurrentCursor
                     Me.RefreshTaskListPlus()
             End Select
+            frmSelectEntity.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "AttachToParent")
