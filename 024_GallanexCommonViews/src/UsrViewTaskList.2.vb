@@ -168,11 +168,11 @@ Partial Public Class UsrViewTaskList
                             ' RemoveHandler runs before AddHandler so that setting Advanced more
                             ' than once leaves exactly one subscription. Removing a handler that
                             ' was never added does nothing.
-                            RemoveHandler Me.HostApplication.CurrentContactChanged, AddressOf Me.RefreshTaskListDetailsView
-                            AddHandler Me.HostApplication.CurrentContactChanged, AddressOf Me.RefreshTaskListDetailsView
-                        Case GallanexEnumorators.EntityTabMode.People
                             RemoveHandler Me.HostApplication.CurrentCompanyChanged, AddressOf Me.RefreshTaskListDetailsView
                             AddHandler Me.HostApplication.CurrentCompanyChanged, AddressOf Me.RefreshTaskListDetailsView
+                        Case GallanexEnumorators.EntityTabMode.People
+                            RemoveHandler Me.HostApplication.CurrentContactChanged, AddressOf Me.RefreshTaskListDetailsView
+                            AddHandler Me.HostApplication.CurrentContactChanged, AddressOf Me.RefreshTaskListDetailsView
                         Case GallanexEnumorators.EntityTabMode.Groups
                             RemoveHandler Me.HostApplication.CurrentGroupChanged, AddressOf Me.RefreshTaskListDetailsView
                             AddHandler Me.HostApplication.CurrentGroupChanged, AddressOf Me.RefreshTaskListDetailsView
