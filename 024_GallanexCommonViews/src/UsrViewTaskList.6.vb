@@ -358,7 +358,7 @@ Partial Public Class UsrViewTaskList
         ' because deleting a row that is still in the Added state removes it from the collection
         ' being enumerated.
         For Each row In oDSTasksTypes.Tables(0).Rows
-            If row.Item("Column2") = activityType.Name Then
+            If row.Item("Column2") = origName Then
                 row.Delete()
                 Exit For
             End If
@@ -429,8 +429,9 @@ Partial Public Class UsrViewTaskList
                 ' later.
                 If Me.HostApplication.CurrentViewName = "Act.UI.ITaskView" OrElse Me.loFormFloat Or Me.EntityViewMode = GallanexEnumorators.EntityViewMode.Calendar Then
 
-                    ' Row is -1 when no row is current, and then nothing is rewritten.
-                    If Me.usrGridEXActivities.GridExActivities.Row > -1 Then
+                    ' Row is -1 when no row is current, or the current row holds another activity,
+                    ' and then nothing is rewritten.
+                    If Me.usrGridEXActivities.GridExActivities.Row > -1 AndAlso Me.usrGridEXActivities.GridExActivities.GetRow(Me.usrGridEXActivities.GridExActivities.Row).DataRow.Row("ACTIVITY ActivityId").ToString() = Activity.ActivityId.ToString() Then
                         Dim bolRefreshInternalColorRules As Boolean = IIf(PreferencesTLP.GetValue("Use ACT's Internal Color Rules") = "TRUE", True, False)
                         Dim bolPullContactFields As Boolean = IIf(PreferencesTLP.GetValue("PullContactFields") = "TRUE", True, False)
                         ' Project Entity Manager
@@ -510,7 +511,7 @@ Partial Public Class UsrViewTaskList
                         Dim subentityProject As CustomSubEntityGallanex = CustomSubEntityRelations.getProjectSubEntity(Me.HostFramework, Me.EntityDataMode, Me.EntityManagerProject, oFilterActivity)
 
                         Dim subentityExtender As CustomSubEntityGallanex = CustomSubEntityRelations.setActivityExtenedEntity(Me.HostFramework, Me.EntityDataMode, oFilterActivity, Me.EntityManagerExtended, Me.EntityManagerRelation)
-                        PopulateActivityRowGridEx(Me.HostFramework, dataRow, oFilterActivity, IsCheckedInternalColorRules, Me.usrGridEXActivities.GridExActivities, "", IsCheckedPullContactFields, subentityProject, Me.EntityManagerProject, subentityExtender, Me.EntityManagerExtended, Me.RTFTextBox, Me.HourFormat, False, False)
+                        PopulateActivityRowGridEx(Me.HostFramework, dataRow, oFilterActivity, IsCheckedInternalColorRules, Me.usrGridEXActivities.GridExActivities, GetDataMembersColorRule(), IsCheckedPullContactFields, subentityProject, Me.EntityManagerProject, subentityExtender, Me.EntityManagerExtended, Me.RTFTextBox, Me.HourFormat, False, False)
 
                         ' The new activity is appended without reloading, so it sits at the end
                         ' until the next full refresh.

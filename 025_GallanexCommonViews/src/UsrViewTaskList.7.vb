@@ -428,7 +428,7 @@ Partial Public Class UsrViewTaskList
         Dim foundRef As Boolean = False
 
         For Each dRow In oDSTasksTypes.Tables(0).Rows
-            If dRow.Item("Column2") = activityType.Name Then
+            If dRow.Item("Column2") = origName Then
                 dRow.Delete()
 
                 Exit For
@@ -550,7 +550,7 @@ Partial Public Class UsrViewTaskList
 
 
                     '-- this takes care of view Entity details, if in view then do not refresh, wait until to happens to reset the Activity Array
-                    If usrGridEXActivities.GridExActivities.Row > -1 Then
+                    If usrGridEXActivities.GridExActivities.Row > -1 AndAlso usrGridEXActivities.GridExActivities.GetRow(usrGridEXActivities.GridExActivities.Row).DataRow.Row("ACTIVITY ActivityId").ToString() = Activity.ActivityId.ToString() Then
 
                         '-- these must be on the Preferences form fro users to make decisions on them
                         Dim bUseACTColorRule As Boolean = CBool(IIf(PreferencesTLP.GetValue("Use ACT's Internal Color Rules") = "TRUE", True, False))
@@ -675,7 +675,7 @@ Partial Public Class UsrViewTaskList
 
                         ActivityExtendedEntity = Gallanex.Common.Classes.CustomSubEntityRelations.setActivityExtenedEntity(HostApplication, HostFramework, EntityDataMode, oActivity, EntityManagerExtended, EntityManagerRelation)
 
-                        Gallanex.Common.Classes.Activities.PopulateActivityRowGridEx(HostApplication, HostFramework, DataRow, oActivity, bUseACTColorRule, usrGridEXActivities.GridExActivities, "", bPullContactsFields, ProjectSubEntity, EntityManagerProject, _
+                        Gallanex.Common.Classes.Activities.PopulateActivityRowGridEx(HostApplication, HostFramework, DataRow, oActivity, bUseACTColorRule, usrGridEXActivities.GridExActivities, GetDataMembersColorRule(), bPullContactsFields, ProjectSubEntity, EntityManagerProject, _
                                                 ActivityExtendedEntity, EntityManagerExtended, Me.RTFTextBox, Me.HourFormat, False, False)
 
                         oDSTasks.Tables("Tasks").Rows.Add(DataRow)
