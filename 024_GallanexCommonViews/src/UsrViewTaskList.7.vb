@@ -153,8 +153,8 @@ Partial Public Class UsrViewTaskList
                 ' Same host week bounds as "Current Week", moved forward seven days.
                 HostApplication.UIActivityManager.CurrentWeek(StartDate, EndDate) : StartDate = StartDate.AddDays(7) : EndDate = EndDate.AddDays(7)
             ElseIf selected = "Next Month" Then
-                StartDate = DateTime.Today.AddDays(0 - DateTime.Today.Day).AddMonths(1).AddDays(1)
-                EndDate = DateTime.Today.AddDays(0 - DateTime.Today.Day).AddMonths(2).AddDays(1).Subtract(New TimeSpan(1))
+                StartDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(1)
+                EndDate = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
             ElseIf selected = "Custom..." Then
                 Try
                     ' And, not AndAlso, so both preferences are read; both must be non-empty for

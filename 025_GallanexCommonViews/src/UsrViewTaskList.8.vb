@@ -124,8 +124,8 @@ Partial Public Class UsrViewTaskList
                     current = current.AddDays(7)
                     current1 = current1.AddDays(7)
                 Case Is = "Next Month"
-                    current = DateTime.Today.AddDays(-(DateTime.Today.Day)).AddMonths(1).AddDays(1)
-                    current1 = DateTime.Today.AddDays(-(DateTime.Today.Day)).AddMonths(2).AddDays(1).Subtract(New TimeSpan(1))
+                    current = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(1)
+                    current1 = New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
                 Case Is = "Custom..."
                     Try
                         ' Both stored ends must be non-empty. If either is empty or fails to
