@@ -144,9 +144,9 @@ Partial Public Class UsrViewTaskList
 
                     Case "Next Month"
                         ' Start is the 1st of next month and end is one tick before the 1st of the
-                        ' month after, both built from "month/01/year" text.
-                        StartDate = Month(DateAdd("m", 1, Today)) & "/01/" & Year(DateAdd("m", 1, Today))
-                        EndDate = CDate(Month(DateAdd("m", 2, Today)) & "/01/" & Year(DateAdd("m", 2, Today))) - New System.TimeSpan(1)
+                        ' month after, both built from the 1st of this month.
+                        StartDate = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(1)
+                        EndDate = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(2) - New System.TimeSpan(1)
 
                     Case "Custom..."
                         Try
@@ -182,7 +182,11 @@ Partial Public Class UsrViewTaskList
             Return Gallanex.Common.Classes.Activities.GetActivitiesForTaskList(HostFramework, StartDate, EndDate, dsTypes, dsPriorities, dsUsers, Me.PreferencesTLP.GetValue("Show Cleared Tasks") = "TRUE", Me.PreferencesTLP.GetValue("Show Private") = "TRUE", Me.PreferencesTLP.GetValue("Only Show Timeless") = "TRUE")
 
         Catch ex As Exception
-            LogError.Write(ex, "GetActivities - " & Me.GridEXDateRange.SelectedItems(0).GetRow().DataRow.key)
+            If Me.GridEXDateRange.SelectedItems.Count <> 0 Then
+                LogError.Write(ex, "GetActivities - " & Me.GridEXDateRange.SelectedItems(0).GetRow().DataRow.key)
+            Else
+                LogError.Write(ex, "GetActivities")
+            End If
             Return Nothing
         End Try
 
@@ -313,7 +317,7 @@ Partial Public Class UsrViewTaskList
         Try
             ' Current preferences are saved before the settings dialog opens.
             Me.SavePreferences()
-            Dim frm As New Global.Gallanex.Common.Views.frmSettingsTaskList(Me.HostApplication, Me.HostFramework, Me.oDSSubEntities, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Dealmaker, Global.Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.TaskList, String.Empty, String.Empty, Me.PreferencesDIT, Nothing, Me.PreferencesTLP)
+            Using frm As New Global.Gallanex.Common.Views.frmSettingsTaskList(Me.HostApplication, Me.HostFramework, Me.oDSSubEntities, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Dealmaker, Global.Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.TaskList, String.Empty, String.Empty, Me.PreferencesDIT, Nothing, Me.PreferencesTLP)
 
             ' On OK the lists are rebound from the settings files, then the preferences are
             ' reloaded and the list is refreshed. On any other result nothing here changes.
@@ -322,6 +326,7 @@ Partial Public Class UsrViewTaskList
                 Me.LoadPreferences()
                 Me.RefreshTaskList()
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")

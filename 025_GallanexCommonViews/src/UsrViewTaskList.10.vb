@@ -344,6 +344,7 @@ Partial Public Class UsrViewTaskList
 
          Dim newMultipleToDoForm As New Gallanex.Common.Views.frmActivitesMultiple(HostApplication, HostFramework)
          newMultipleToDoForm.ShowDialog()
+         newMultipleToDoForm.Dispose()
 
          AddHostAppplicationHandlers()
          RefreshTaskList()
