@@ -318,7 +318,6 @@ Partial Public Class UsrViewTaskList
         If File.Exists(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory) = False Then
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid, ApplicationMode)
         Else
-            GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid, ApplicationMode)
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayout, mGrid, ApplicationMode)
         End If
     End Sub
@@ -363,13 +362,14 @@ Partial Public Class UsrViewTaskList
     End Sub
     ''' <summary>
     ''' Toggles the automatic filter row. Switching it on also colours the row yellow and sets
-    ''' its prompt text. mnuFilterOff.Click is handled here and by mnuFilterOff_Click as well.
+    ''' its prompt text. mnuFilterOff.Click is handled here and by mnuFilterOff_Click as well;
+    ''' mnuFilterOff only turns the row off.
     ''' </summary>
     Private Sub mnuFilter_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuFilterOff.Click, mnuACT_Filter_Task_list.Click, mnuFilter2.Click
         Try
             If Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic Then
                 Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.None
-            Else
+            ElseIf e.Command.Key <> mnuFilterOff.Key Then
                 Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic
                 Me.usrGridEXActivities.GridExActivities.FilterRowFormatStyle.BackColor = Color.Yellow
                 Me.usrGridEXActivities.GridExActivities.BuiltInTexts.Item(GridEXBuiltInText.NewFilterConditionPrompt) = "Enter lookup text on this line, then hit the 'Enter' key"
@@ -585,7 +585,7 @@ Partial Public Class UsrViewTaskList
     End Sub
 
     ''' <summary>
-    ''' mnuFilter_Click also handles this click and toggles the filter row.
+    ''' mnuFilter_Click also handles this click and turns the filter row off.
     ''' </summary>
     Private Sub mnuFilterOff_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuFilterOff.Click
         Try

@@ -209,7 +209,6 @@ Partial Class UsrViewTaskList
         If Not Io.File.Exists(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory) Then
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid)
         Else
-            GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid)
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayout, mGrid)
         End If
     End Sub
@@ -257,13 +256,13 @@ Partial Class UsrViewTaskList
 
     ''' <summary>
     ''' Toggles the grid filter row. mnuFilterOff is also handled by mnuFilterOff_Click, so clicking
-    ''' it both toggles the mode and removes the filters.
+    ''' it both turns the filter row off and removes the filters.
     ''' </summary>
     Private Sub mnuFilter_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuFilterOff.Click, mnuACT_Filter_Task_list.Click, mnuFilter2.Click
         Try
             If (usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic) Then
                 usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.None
-            Else
+            ElseIf e.Command.Key <> mnuFilterOff.Key Then
                 usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic
                 ' The yellow row colour and the hint text are set only when the filter row is
                 ' being turned on.
@@ -456,7 +455,7 @@ Partial Class UsrViewTaskList
     Private Sub mnuFilterOff_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuFilterOff.Click
         Try
             ' Clears the filter conditions. The same click also runs mnuFilter_Click, which
-            ' toggles the filter mode.
+            ' turns the filter row off.
             Me.usrGridEXActivities.GridExActivities.RemoveFilters()
         Catch ex As Exception
             LogError.Write(ex, "UsrViewTaskList:mnuFilterOff_Click")

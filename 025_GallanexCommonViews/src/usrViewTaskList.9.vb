@@ -257,7 +257,6 @@ Partial Public Class UsrViewTaskList
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid)
 
         Else
-            GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayoutFactory, mGrid)
             GridExSaveLayouts(PreferencesTLP.AppLayoutFolder & PreferencesTLP.xmlFileNameBaseLayout, mGrid)
         End If
 
@@ -303,14 +302,14 @@ Partial Public Class UsrViewTaskList
 
     ''' <summary>
     ''' Toggles between the automatic filter row and no filter row. mnuFilterOff is also handled by
-    ''' mnuFilterOff_Click, so one click on it runs both handlers.
+    ''' mnuFilterOff_Click, so one click on it runs both handlers; it only turns the filter row off.
     ''' </summary>
     Private Sub mnuFilter_Click(ByVal sender As System.Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuFilterOff.Click, mnuACT_Filter_Task_list.Click, mnuFilter2.Click
 
         Try
             If Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic Then
                 Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.None
-            Else
+            ElseIf e.Command.Key <> mnuFilterOff.Key Then
                 Me.usrGridEXActivities.GridExActivities.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic
 
                 'filter line
