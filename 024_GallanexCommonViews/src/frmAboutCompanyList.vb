@@ -105,10 +105,8 @@ Public Class frmAboutCompanyList
 #Region " Action Methods "
 
     Private Sub uiBtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnApply.Click
-        ' Handlers run before SavePreferences, so they see the preferences as they were before
-        ' this save.
-        RaiseEvent PreferencesSaved()
         usrAboutCompanyList.SavePreferences()
+        RaiseEvent PreferencesSaved()
     End Sub
 
     Private Sub uiBtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnCancel.Click
@@ -118,11 +116,11 @@ Public Class frmAboutCompanyList
     End Sub
 
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
-        ' Same order as Apply: listeners are notified before the save, and only then does the form
+        ' Same order as Apply: listeners are notified after the save, and only then does the form
         ' close.
-        RaiseEvent PreferencesSaved()
         Me.DialogResult = DialogResult.OK
         usrAboutCompanyList.SavePreferences()
+        RaiseEvent PreferencesSaved()
         Me.Close()
     End Sub
 

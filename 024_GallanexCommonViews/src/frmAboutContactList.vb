@@ -83,8 +83,8 @@ Public Class frmAboutContactList
 
 
     Private Sub uiBtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnApply.Click
-        RaiseEvent PreferencesSaved()
         Me.usrAboutContactList.SavePreferences()
+        RaiseEvent PreferencesSaved()
     End Sub
 
     Private Sub uiBtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnCancel.Click
@@ -95,9 +95,9 @@ Public Class frmAboutContactList
     End Sub
 
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
-        RaiseEvent PreferencesSaved()
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.usrAboutContactList.SavePreferences()
+        RaiseEvent PreferencesSaved()
         Me.Close()
     End Sub
 

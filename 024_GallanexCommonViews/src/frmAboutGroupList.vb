@@ -92,9 +92,8 @@ Public Class frmAboutGroupList
 
     Private Sub uiBtnApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnApply.Click
 
-        ' Listeners run synchronously here, before SavePreferences is called.
-        RaiseEvent PreferencesSaved()
         usrAboutGroupList.SavePreferences()
+        RaiseEvent PreferencesSaved()
     End Sub
 
     Private Sub uiBtnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnCancel.Click
@@ -103,10 +102,9 @@ Public Class frmAboutGroupList
     End Sub
 
     Private Sub uiBtnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
-        ' Listeners run synchronously here, before SavePreferences is called.
-        RaiseEvent PreferencesSaved()
         Me.DialogResult = Windows.Forms.DialogResult.OK
         usrAboutGroupList.SavePreferences()
+        RaiseEvent PreferencesSaved()
         Me.Close()
     End Sub
 

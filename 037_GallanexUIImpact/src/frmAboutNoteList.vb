@@ -30,13 +30,13 @@ Public Class frmAboutNoteList
     End Sub
 
     Private Sub uiBtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnApply.Click
-        RaiseEvent PreferencesSaved()
         Me.usrAboutNoteList.SavePreferences()
+        RaiseEvent PreferencesSaved()
     End Sub
 
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
-        RaiseEvent PreferencesSaved()
         Me.usrAboutNoteList.SavePreferences()
+        RaiseEvent PreferencesSaved()
         Me.Close()
     End Sub
 End Class
