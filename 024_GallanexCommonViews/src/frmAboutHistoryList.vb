@@ -106,8 +106,8 @@ Public Class frmAboutHistoryList
 
     Private Sub uiBtnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnApply.Click
 
-        RaiseEvent PreferencesSaved()
         Me.usrAboutHistoryList.SavePreferences()
+        RaiseEvent PreferencesSaved()
 
     End Sub
 
@@ -120,10 +120,10 @@ Public Class frmAboutHistoryList
 
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
 
-        RaiseEvent PreferencesSaved()
         Me.DialogResult = Windows.Forms.DialogResult.OK
 
         Me.usrAboutHistoryList.SavePreferences()
+        RaiseEvent PreferencesSaved()
 
         Me.Close()
 
