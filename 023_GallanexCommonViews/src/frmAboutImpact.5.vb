@@ -76,7 +76,9 @@ Partial Public Class frmAboutImpact
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
             tracefile.Write("Before : Me.Preferences.SaveModulesDataSet")
-            Preferences.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
+            ' A failed load leaves the table empty (a load always adds the built-in views), and
+            ' that empty table is not written over the user's file.
+            If AvailViewsDataTable.Rows.Count > 0 Then Preferences.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
 
             tracefile.Write("Before : ActivityTracking.Switch")
             Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch", chkProjectMasterSwitch.Checked.ToString.ToUpper)

@@ -60,9 +60,10 @@ Partial Public Class frmDesignerCal
             PreferencesCVP.SetValue("Calendar.UseGradientFill", IIf(UiChkGradientFill.Checked = True, "TRUE", "FALSE"))
 
             ' A failure while saving the views table is logged, and the remaining settings are
-            ' still written.
+            ' still written. An empty table is a failed load (a load always adds the built-in
+            ' views) and is not written over the user's file.
             Try
-                PreferencesToolkit.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
+                If AvailViewsDataTable.Rows.Count > 0 Then PreferencesToolkit.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "SavePreferences: SaveSubEntitiesDataSet")
             End Try

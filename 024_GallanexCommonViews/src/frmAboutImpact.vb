@@ -286,8 +286,8 @@ Partial Public Class frmAboutImpact
 
         Try
 
-            'Reload the datatable to have it unbound
-            odsAvailViews = New DataTable("AvailViews")
+            'Clear the datatable so a failed load leaves nothing to write
+            odsAvailViews = Nothing
 
             'Get The Sub Entities
             odsAvailViews = Preferences.GetSubEntitiesDataTableOptions(HostFramework, PluginMode, oDSSubEntities, UserDirectory & HostFramework.Contacts.GetMyRecord.ID.ToString & ".xml")
@@ -316,7 +316,7 @@ Partial Public Class frmAboutImpact
             Cursor.Current = Cursors.WaitCursor
 
             'Global Settings (applies to custom tables, addin tables, groups, activities etc..)
-            odsAvailViews.WriteXml(UserDirectory & HostFramework.Contacts.GetMyRecord.ID.ToString & ".xml", XmlWriteMode.WriteSchema)
+            If odsAvailViews IsNot Nothing Then odsAvailViews.WriteXml(UserDirectory & HostFramework.Contacts.GetMyRecord.ID.ToString & ".xml", XmlWriteMode.WriteSchema)
 
 
             'Activate all the tab controls.
@@ -601,8 +601,9 @@ Partial Public Class frmAboutImpact
 
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
 
-        Dim f As New frmAboutImpactMore(HostApplication, HostFramework, PreferencesMemory, Preferences)
-        f.ShowDialog()
+        Using f As New frmAboutImpactMore(HostApplication, HostFramework, PreferencesMemory, Preferences)
+            f.ShowDialog()
+        End Using
 
     End Sub
 
@@ -659,8 +660,9 @@ Partial Public Class frmAboutImpact
 
     Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
 
-        Dim oPanel As New frmAboutImpactAdmin(HostApplication, HostFramework, PluginMode, oDSSubEntities, Preferences)
-        oPanel.ShowDialog()
+        Using oPanel As New frmAboutImpactAdmin(HostApplication, HostFramework, PluginMode, oDSSubEntities, Preferences)
+            oPanel.ShowDialog()
+        End Using
 
     End Sub
 

@@ -93,7 +93,9 @@ Partial Public Class frmAboutImpact
         Try
             appOldCursor = Cursor.Current
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            Preferences.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
+            ' A failed load leaves the table empty (a load always adds the built-in views), and
+            ' that empty table is not written over the user's file.
+            If AvailViewsDataTable.Rows.Count > 0 Then Preferences.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
             odsTypesProjects.WriteXml(Preferences.xmlFileNameCalendarTypesProjects, XmlWriteMode.WriteSchema)
             ' The switch is keyed per database. Boolean.ToString().ToUpper gives "TRUE" or
             ' "FALSE".

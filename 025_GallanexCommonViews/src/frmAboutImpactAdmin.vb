@@ -70,7 +70,8 @@ Public Class frmAboutImpactAdmin
         Try
             odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
 
-            If AvailViewsFile IsNot Nothing Then
+            ' An empty table is a failed load (a load always adds the built-in views): not written.
+            If AvailViewsFile IsNot Nothing AndAlso AvailViewsDataTable.Rows.Count > 0 Then
                 AvailViewsDataTable.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
             End If
 

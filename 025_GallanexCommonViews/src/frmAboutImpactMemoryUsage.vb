@@ -20,11 +20,6 @@ Public Class frmAboutImpactMemoryUsage
     Private HostApplication As Act.UI.ActApplication
     Private HostFramework As Act.Framework.ActFramework
     Private Preferences As Gallanex.Common.Classes.Preferences_Memory
-    ''' <summary>
-    ''' Keeps the entry assembly's simple name (the text before the first comma of its full name)
-    ''' and uses it as the process name for every memory reading.
-    ''' </summary>
-    Private ACTProcessName As Object = System.Reflection.Assembly.GetEntryAssembly.ToString.Substring(0, System.Reflection.Assembly.GetEntryAssembly.ToString.IndexOf(","))
 
     Private Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" Alias "SetProcessWorkingSetSize" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
 
@@ -33,8 +28,8 @@ Public Class frmAboutImpactMemoryUsage
     ''' <summary>
     ''' Both values are working-set sizes in bytes.
     ''' </summary>
-    Dim BaseLineMemoryUsage As Integer = 0
-    Dim CurrentMemoryUsage As Integer = 0
+    Dim BaseLineMemoryUsage As Long = 0
+    Dim CurrentMemoryUsage As Long = 0
     Dim CurrentMemoryUsageString As String = "NA"
 
     Private AMM_urn_Menu As String = "act-ui://com.act/application/menu/tools/MemResetMenu"
@@ -158,12 +153,6 @@ Public Class frmAboutImpactMemoryUsage
         tmrRefresh_Tick(sender, e)
 
         Try
-            If Process.GetProcessesByName(ACTProcessName).Length = 0 Then
-                MessageBox.Show("ActSage is not running at this time. Process name = " + ACTProcessName, "ActSage", MessageBoxButtons.OK)
-                ' Exiting here also skips adding the tracker and wiring the handlers below.
-                Exit Sub
-            End If
-
             'Add Memory Tracker Control
             If MemoryTracker Is Nothing OrElse MemoryTracker.IsDisposed Then
                 MemoryTracker = New MemoryTracker
@@ -184,10 +173,9 @@ Public Class frmAboutImpactMemoryUsage
 
     Private Sub tmrRefresh_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrRefresh.Tick
 
-        ' Index 0 needs at least one process with this name; if several share it, the first one
-        ' returned is used. RefreshMemory compares against this reading, so a reset decision uses
-        ' the value from the latest tick.
-        CurrentMemoryUsage = CInt(System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64)
+        ' The reading is this process's own. RefreshMemory compares against it, so a reset
+        ' decision uses the value from the latest tick.
+        CurrentMemoryUsage = System.Diagnostics.Process.GetCurrentProcess().WorkingSet64
 
         'current memory tool bar
         Try
@@ -203,12 +191,12 @@ Public Class frmAboutImpactMemoryUsage
             lblMemoryUpdate.Text = "Peak: " + _
                                 Format(BaseLineMemoryUsage / 1024, "###,###") + _
                                 " K  -  Current: " + _
-                                Format((System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64) / 1024, "###,###") + " K"
+                                Format((System.Diagnostics.Process.GetCurrentProcess().WorkingSet64) / 1024, "###,###") + " K"
 
             'Set the BaseLineMemoryUsage as the 1st reading
             If BaseLineMemoryUsage = 0 Then
                 ' Set only once, from the first reading, and not raised afterwards here.
-                BaseLineMemoryUsage = CInt(System.Diagnostics.Process.GetProcessesByName(ACTProcessName)(0).WorkingSet64)
+                BaseLineMemoryUsage = System.Diagnostics.Process.GetCurrentProcess().WorkingSet64
             End If
 
             MemoryTracker.RefreshGraph()

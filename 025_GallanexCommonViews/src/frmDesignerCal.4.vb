@@ -70,8 +70,9 @@ Partial Public Class frmDesignerCal
 
             Try
                 ' This has its own Try so that a failed table save is logged and the activity
-                ' tracking switches below are still written.
-                PreferencesToolkit.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
+                ' tracking switches below are still written. An empty table is a failed load (a
+                ' load always adds the built-in views) and is not written over the user's file.
+                If AvailViewsDataTable.Rows.Count > 0 Then PreferencesToolkit.SaveModulesDataSet(HostFramework, AvailViewsDataTable)
             Catch ex As Exception
                 LogError.Write(ex, "SavePreferences: SaveSubEntitiesDataSet")
             End Try
