@@ -40,6 +40,7 @@ Public Class frmAboutImpactAdmin
     Private Preferences As Classes.Preferences_Impact
     Private odsAvailUsers As DataTable = New DataTable("AvailUsers")
     Private AvailViewsDataTable As Classes.ModuleOptions.AvailViewsDataTable
+    Private UsersLoaded As Boolean = False
 
     Public Sub New(ByVal HostApplication As Act.UI.ActApplication, _
                   ByVal HostFramework As Act.Framework.ActFramework, _
@@ -68,14 +69,15 @@ Public Class frmAboutImpactAdmin
     End Sub
     Private Sub SavePreferences()
         Try
-            odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
+            If UsersLoaded Then odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
             ' This stays Nothing until a user's modules have been loaded once. Until then only the user
-            ' list is saved.
-            If (AvailViewsFile IsNot Nothing) Then
+            ' list is saved. An empty table is a failed load (a load always adds the built-in views).
+            If (AvailViewsFile IsNot Nothing) AndAlso AvailViewsDataTable.Rows.Count > 0 Then
                 AvailViewsDataTable.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
             End If
         Catch ex As Exception
             Utilities.LogError.Write(ex, "SavePreferences")
+            MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -249,6 +251,7 @@ Public Class frmAboutImpactAdmin
             items.Add(New Janus.Windows.GridEX.GridEXValueListItem(3, "LockDown"))
 
             GridEXUsers.SetDataBinding(odsAvailUsers, "")
+            UsersLoaded = True
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "LoadAvailUsers")

@@ -22,6 +22,7 @@ Public Class frmAboutImpactAdmin
 
     Private odsAvailUsers As New DataTable("AvailUsers")
     Private odsAvailViews As New DataTable("AvailViews")
+    Private UsersLoaded As Boolean = False
 
     Private ReadOnly Property UserDirectory()
         Get
@@ -65,10 +66,11 @@ Public Class frmAboutImpactAdmin
 
 
         Try
-            odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
+            If UsersLoaded Then odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
             If AvailViewsFile IsNot Nothing Then odsAvailViews.WriteXml(AvailViewsFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
             LogError.Write(ex, "SavePreferences")
+            MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub LoadAvailViews()
@@ -223,6 +225,7 @@ Public Class frmAboutImpactAdmin
             oValueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(1, "Runtime"))
             oValueList.Add(New Janus.Windows.GridEX.GridEXValueListItem(2, "Designer"))
             GridEXUsers.SetDataBinding(odsAvailUsers, "")
+            UsersLoaded = True
 
         Catch ex As Exception
             LogError.Write(ex, "LoadAvailUsers")

@@ -79,6 +79,7 @@ Public Class frmAboutImpactAdminModule
       odsAvailUsers.WriteXml(Me.UsersAdminFile, XmlWriteMode.WriteSchema)
     Catch ex As Exception
       LogError.Write(ex, "SavePreferences")
+      MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
   End Sub
 

@@ -375,7 +375,7 @@ Partial Class frmAboutImpactAdmin
         '
         'frmAboutImpactAdmin
         '
-        Me.AcceptButton = Me.uiBtnCancel
+        Me.AcceptButton = Me.uiBtnOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White

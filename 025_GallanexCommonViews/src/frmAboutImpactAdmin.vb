@@ -10,6 +10,7 @@ Public Class frmAboutImpactAdmin
     Private Preferences As Gallanex.Common.Classes.Preferences_Impact
     Private odsAvailUsers As New DataTable("AvailUsers")
     Private AvailViewsDataTable As Gallanex.Common.Classes.ModuleOptions.AvailViewsDataTable
+    Private UsersLoaded As Boolean = False
 
 
     ''' <summary>
@@ -64,11 +65,11 @@ Public Class frmAboutImpactAdmin
 
     ''' <summary>
     ''' Both files are written with their schema so ReadXml can restore the column types. Errors are
-    ''' logged and not raised, so OK and Apply still go ahead when a write fails.
+    ''' logged and shown, not raised, so OK and Apply still go ahead when a write fails.
     ''' </summary>
     Private Sub SavePreferences()
         Try
-            odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
+            If UsersLoaded Then odsAvailUsers.WriteXml(UsersAdminFile, XmlWriteMode.WriteSchema)
 
             ' An empty table is a failed load (a load always adds the built-in views): not written.
             If AvailViewsFile IsNot Nothing AndAlso AvailViewsDataTable.Rows.Count > 0 Then
@@ -77,6 +78,7 @@ Public Class frmAboutImpactAdmin
 
         Catch ex As Exception
             LogError.Write(ex, "SavePreferences")
+            MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub LoadAvailViews()
@@ -232,6 +234,7 @@ Public Class frmAboutImpactAdmin
             ' The table is bound after the value list is set up, so the AppMode column shows its
             ' text labels from the start.
             GridEXUsers.SetDataBinding(odsAvailUsers, "")
+            UsersLoaded = True
 
 
         Catch ex As Exception
