@@ -115,7 +115,7 @@ Public NotInheritable Class frmActivitesMultiple
                                " activities for " & lstUsers.SelectedItems.Count.ToString() & " selected users?", _
                                "Scheduler", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
-                Dim f1 As New frmProgressBar
+                Using f1 As New frmProgressBar
                 f1.Text = "Creating activities"
                 f1.Visible = True
 
@@ -180,6 +180,7 @@ Public NotInheritable Class frmActivitesMultiple
                 Next
 
                 f1.Close()
+                End Using
 
                 MessageBox.Show(HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities created.", "Activities", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
