@@ -216,14 +216,14 @@ Public Class frmActivitySeries
                         Select Case strDisplayColumns
 
                             Case "USER"
-                                If CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner IsNot Nothing Then
+                                If TypeOf sender Is Global.Janus.Windows.Schedule.Schedule AndAlso CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner IsNot Nothing Then
                                     CalendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
                                 Else
                                     CalendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(HostFramework.Contacts.GetMyRecord.ID)
                                 End If
                             Case "RESOURCE"
                             Case "TYPE"
-                                If CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner IsNot Nothing Then
+                                If TypeOf sender Is Global.Janus.Windows.Schedule.Schedule AndAlso CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner IsNot Nothing Then
                                     ActivityType = HostFramework.Activities.GetActivityType(CType(sender, Global.Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
                                 End If
                             Case "PRIORITYNAME"
@@ -318,6 +318,8 @@ Public Class frmActivitySeries
                     Activity.OccurTime = Item.StartTime
                     Activity.OccurEndTime = Item.EndTime
                     Activity.Regarding = Item.Text
+                    If Activity.UseAllDayBanner AndAlso Activity.Regarding.StartsWith("[B] ") Then Activity.Regarding = Activity.Regarding.Substring(4)
+                    If Activity.IsPrivate AndAlso Activity.Regarding.StartsWith("[P] ") Then Activity.Regarding = Activity.Regarding.Substring(4)
                     Activity.Update()
                     ' The refresh replaces every timeline item, including the one just changed.
                     RefreshSeriesList()

@@ -141,7 +141,7 @@ Public Class frmActivitySeries
 
                 i.Text = activity.Regarding
                 ' The prefixes are applied private first, then banner, so an item reads "[B] [P]
-                ' Regarding". TimeLine1_ItemChanged copies this text back into Regarding.
+                ' Regarding". TimeLine1_ItemChanged strips them again before it saves Regarding.
                 If (activity.IsPrivate) Then i.Text = "[P] " + i.Text
                 If (activity.UseAllDayBanner) Then i.Text = "[B] " + i.Text
                 ' EditActivity and TimeLine1_ItemChanged read the activity back from Tag.
@@ -286,7 +286,7 @@ Public Class frmActivitySeries
 
                         Select Case ddd
                             Case "USER"
-                                If (Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing) Then
+                                If (TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing) Then
                                     calendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New System.Guid(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
                                 Else
                                     calendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(HostFramework.Contacts.GetMyRecord.ID)
@@ -298,7 +298,7 @@ Public Class frmActivitySeries
 
 
                             Case "TYPE"
-                                If (Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing) Then
+                                If (TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing) Then
                                     activityType = HostFramework.Activities.GetActivityType(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
 
                                 End If
@@ -412,11 +412,14 @@ Public Class frmActivitySeries
                 Dim myActivity As Act.Framework.Activities.Activity = CType(cliclkedItem.Tag, Act.Framework.Activities.Activity)
                 If (myActivity IsNot Nothing) Then
 
-                    ' Start, end and text are all copied from the item, so the item's displayed
-                    ' text becomes the saved Regarding.
+                    ' Start, end and text are all copied from the item; the display prefixes are
+                    ' removed from the text before it is saved as Regarding.
                     myActivity.OccurTime = cliclkedItem.StartTime
                     myActivity.OccurEndTime = cliclkedItem.EndTime
-                    myActivity.Regarding = cliclkedItem.Text
+                    Dim NewRegarding As String = cliclkedItem.Text
+                    If (myActivity.UseAllDayBanner AndAlso NewRegarding.StartsWith("[B] ")) Then NewRegarding = NewRegarding.Substring(4)
+                    If (myActivity.IsPrivate AndAlso NewRegarding.StartsWith("[P] ")) Then NewRegarding = NewRegarding.Substring(4)
+                    myActivity.Regarding = NewRegarding
                     myActivity.Update()
                     ' The item list is rebuilt from the saved activities, so display prefixes and
                     ' the range start are recomputed.

@@ -220,7 +220,7 @@ Public Class frmActivitySeries
 
                         Select Case Preferences.GetValue("Calendar.MultipleColumns")
                             Case "USER"
-                                If CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+                                If Not TypeOf sender Is Janus.Windows.Schedule.Schedule OrElse CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
                                     mcr = Me.HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(HostFramework.Contacts.GetMyRecord.ID)
                                 Else
                                     mcr = Me.HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Key))
@@ -228,7 +228,7 @@ Public Class frmActivitySeries
                             Case "RESOURCE"
 
                             Case "TYPE"
-                                If Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
+                                If TypeOf sender Is Janus.Windows.Schedule.Schedule AndAlso Not CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner Is Nothing Then
                                     'multiple columns are facilitated in regards to type (same type but different resource or user or priority)
                                     atm = HostFramework.Activities.GetActivityType(CType(sender, Janus.Windows.Schedule.Schedule).CurrentOwner.Text)
                                 End If
@@ -318,6 +318,8 @@ Public Class frmActivitySeries
                     a.OccurTime = titem.StartTime
                     a.OccurEndTime = titem.EndTime
                     a.Regarding = titem.Text
+                    If a.UseAllDayBanner AndAlso a.Regarding.StartsWith("[B] ") Then a.Regarding = a.Regarding.Substring(4)
+                    If a.IsPrivate AndAlso a.Regarding.StartsWith("[P] ") Then a.Regarding = a.Regarding.Substring(4)
                     a.Update()
                     ' The refresh rebuilds every timeline item, so item references taken before
                     ' this call no longer belong to the timeline.
