@@ -193,26 +193,13 @@ Public Class frmRulesCVP
             SetColorToLabel(Me.lblBkgColor1, cColorRule.FormatStyle.BackColor)
             SetColorToLabel(Me.lblBkgColorTop, cColorRule.FormatStyle.BackColor)
             SetColorToLabel(Me.lblBkgColor2, cColorRule.FormatStyle.BackColorGradient)
-            ' Only one style is shown, with this precedence: Bold, Italic, Strikeout, Underline. A
-            ' bold italic rule shows as bold only.
-            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = _
-                   New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Bold)
-            ElseIf cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = _
-                    New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Italic)
-
-            ElseIf cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = _
-                    New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Strikeout)
-            ElseIf cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-
-                lblRowsFont.Font = _
-                    New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Underline)
-            Else
-                lblRowsFont.Font = _
-                    New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Regular)
-            End If
+            ' Every style the rule sets is shown, so a bold italic rule shows as bold italic.
+            Dim fontStyleToShow As FontStyle = FontStyle.Regular
+            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+            If cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+            If cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+            If cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+            lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, fontStyleToShow)
 
             ' For example, "8.25 pt. Tahoma". The size is formatted with the current culture.
             lblRowsFont.Text = cColorRule.FormatStyle.Font.Size.ToString & " pt. " & cColorRule.FormatStyle.Font.Name
@@ -358,10 +345,10 @@ Public Class frmRulesCVP
                     cColor.FormatStyle.BackgroundGradientMode = cmbItemBkgStyle.SelectedItem
                     cColor.FormatStyle.Appearance = cmbAppearence.SelectedItem
                     ' Contains with a blank Value1 is saved as IsNull instead.
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                         cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.IsNull
                     End If
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                         MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtValue1.Focus()
                         Return False
@@ -554,6 +541,7 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColrRuleTable")
+            Throw
         End Try
 
     End Sub
@@ -935,6 +923,8 @@ Public Class frmRulesCVP
                         ' into the deleted rule; the file then drops the row.
                         IsDirty = False
                         SaveColorRuleTable()
+                    Else
+                        jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                     End If
                 End If
             End If

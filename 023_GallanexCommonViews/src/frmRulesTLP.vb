@@ -489,20 +489,14 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
                 'Font Options
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                    ' FormatStyle.Font must be set. Otherwise the outer Catch logs the error,
-                    ' and the filter type, day count and Save state below are not refreshed.
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Bold)
-
-                ElseIf mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Italic)
-                ElseIf mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Strikeout)
-                ElseIf mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Underline)
-                Else
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Regular)
-                End If
+                ' FormatStyle.Font must be set. Otherwise the outer Catch logs the error,
+                ' and the filter type, day count and Save state below are not refreshed.
+                Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
                 ' Produces text such as "8.25 pt. Tahoma".
                 lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
 

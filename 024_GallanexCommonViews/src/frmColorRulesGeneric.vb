@@ -21,7 +21,7 @@ Partial Public Class frmColorRulesGeneric
     Private m_TableNameRule As String = String.Empty
 
     ''' <summary>
-    ''' This is set only by cmbCondition_SelectedIndexChanged. SaveColorRule reads it to decide
+    ''' This is set by cmbCondition_SelectedIndexChanged and LoadColorRule. SaveColorRule reads it to decide
     ''' whether Value2 is converted.
     ''' </summary>
     Dim twoValues As Boolean
@@ -198,6 +198,9 @@ Partial Public Class frmColorRulesGeneric
 
             'CONDITION
             Me.cmbCondition.SelectedItem = cColorRule.ConditionOperator
+            twoValues = (cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween)
+            Me.TxtValue2.Visible = twoValues
+            If twoValues Then Me.txtValue1.Width = 84 Else Me.txtValue1.Width = 168
 
             'APPEARANCE Background
             For Each objField As Object In Me.cmbItemBkgStyle.Items
@@ -216,17 +219,12 @@ Partial Public Class frmColorRulesGeneric
             SetColorToLabel(lblBkgColor2, cColorRule.FormatStyle.BackColorGradient)
 
             'FONT
-            If cColorRule.FormatStyle.FontBold = TriState.True Then
-                Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Bold)
-            ElseIf cColorRule.FormatStyle.FontItalic = TriState.True Then
-                Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Italic)
-            ElseIf cColorRule.FormatStyle.FontStrikeout = TriState.True Then
-                Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Strikeout)
-            ElseIf cColorRule.FormatStyle.FontUnderline = TriState.True Then
-                Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Underline)
-            Else
-                Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Regular)
-            End If
+            Dim fontStyleToShow As FontStyle = FontStyle.Regular
+            If cColorRule.FormatStyle.FontBold = TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+            If cColorRule.FormatStyle.FontItalic = TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+            If cColorRule.FormatStyle.FontStrikeout = TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+            If cColorRule.FormatStyle.FontUnderline = TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+            Me.lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, fontStyleToShow)
             ' A 8.25 pt Tahoma font shows as "8.25 pt. Tahoma".
             Me.lblRowsFont.Text = cColorRule.FormatStyle.Font.Size.ToString & " pt. " & cColorRule.FormatStyle.Font.Name
 
@@ -243,6 +241,7 @@ Partial Public Class frmColorRulesGeneric
             ElseIf filterType = "BOOLEAN" Then
                 Me.SetRuleConditionOptions(2)
                 Me.EnableConditions("BOOLEAN")
+                Me.cmbConditionBoolean.Text = CType(cColorRule.Value1, String)
                 Me.txtDateTo.Text = ""
                 Me.txtValue1.Text = cColorRule.Value1
                 Me.TxtValue2.Text = cColorRule.Value1
@@ -374,7 +373,7 @@ Partial Public Class frmColorRulesGeneric
                     ' This check runs after the new values have already been written into cColor.
                     ' When it returns False, the object already carries them, but the XML file is
                     ' not rewritten.
-                    If cColor.ConditionOperator = ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                         MessageBox.Show("Value field cannot be left empty when using 'Contains'. " & _
                                         "Please enter a value in this field or select 'IsNull' as the comparison.", _
                                         "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -537,6 +536,7 @@ Partial Public Class frmColorRulesGeneric
             Me.oDataSetRule.WriteXml(TableNameRule, XmlWriteMode.WriteSchema)
         Catch ex As Exception
             LogError.Write(ex, "SaveColrRuleTable")
+            Throw
         End Try
 
     End Sub
@@ -912,6 +912,8 @@ Partial Public Class frmColorRulesGeneric
                         ' removed.
                         Me.IsDirty = False
                         Me.SaveColorRuleTable()
+                    Else
+                        jsgConditions.AllowDelete = InheritableBoolean.False
                     End If
                 End If
             End If

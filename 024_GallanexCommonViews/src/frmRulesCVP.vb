@@ -232,19 +232,13 @@ Public Class frmRulesCVP
             SetColorToLabel(lblBkgColorTop, cColorRule.FormatStyle.BackColor)
             SetColorToLabel(lblBkgColor2, cColorRule.FormatStyle.BackColorGradient)
 
-            ' Only one style is previewed: bold wins over italic, italic over strikeout, and
-            ' strikeout over underline.
-            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Bold)
-            ElseIf cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Italic)
-            ElseIf cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Strikeout)
-            ElseIf cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Underline)
-            Else
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Regular)
-            End If
+            ' Every style the rule sets is previewed, e.g. bold and italic together.
+            Dim fontStyleToShow As FontStyle = FontStyle.Regular
+            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+            If cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+            If cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+            If cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+            lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, fontStyleToShow)
 
             ' Gives text such as "8.25 pt. Tahoma".
             lblRowsFont.Text = cColorRule.FormatStyle.Font.Size.ToString & " pt. " & cColorRule.FormatStyle.Font.Name
@@ -381,7 +375,7 @@ Public Class frmRulesCVP
                 cColor.FormatStyle.Appearance = cmbAppearence.SelectedItem()
                 ' Contains with a blank Value1 is rejected before anything is written, and the
                 ' user is sent back to the value box.
-                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim() = String.Empty Then
+                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim() = String.Empty) Then
                     MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     txtValue1.Focus()
                     Return False
@@ -557,6 +551,7 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColrRuleTable")
+            Throw
         End Try
 
     End Sub

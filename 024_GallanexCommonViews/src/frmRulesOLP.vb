@@ -180,6 +180,9 @@ Public Class frmRulesOLP
             End If
 
             cmbCondition.SelectedItem = cColorRule.ConditionOperator
+            twoValues = (cColorRule.ConditionOperator = ConditionOperator.Between OrElse cColorRule.ConditionOperator = ConditionOperator.NotBetween)
+            TxtValue2.Visible = twoValues
+            If twoValues Then txtValue1.Width = 84 Else txtValue1.Width = 168
             cmbItemBkgStyle.SelectedItem = cColorRule.FormatStyle.BackgroundGradientMode
             cmbAppearence.SelectedItem = cColorRule.FormatStyle.Appearance
             txtValue1.Text = cColorRule.Value1
@@ -190,19 +193,14 @@ Public Class frmRulesOLP
             SetColorToLabel(lblBkgColorTop, cColorRule.FormatStyle.BackColor)
             SetColorToLabel(lblBkgColor2, cColorRule.FormatStyle.BackColorGradient)
 
-            ' Only one style is shown, in the order bold, italic, strikeout, underline. A rule
-            ' that is both bold and italic is previewed as bold only.
-            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Bold)
-            ElseIf cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Italic)
-            ElseIf cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Strikeout)
-            ElseIf cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Underline)
-            Else
-                lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Regular)
-            End If
+            ' Every style the rule sets is shown, so a rule that is both bold and italic is
+            ' previewed as both.
+            Dim fontStyleToShow As FontStyle = FontStyle.Regular
+            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+            If cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+            If cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+            If cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+            lblRowsFont.Font = New Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, fontStyleToShow)
 
             lblRowsFont.Text = cColorRule.FormatStyle.Font.Size.ToString + " pt. " + cColorRule.FormatStyle.Font.Name
             Select Case cColorRule.FilterType
@@ -215,6 +213,7 @@ Public Class frmRulesOLP
                 Case "BOOLEAN"
                     SetRuleConditionOptions(2)
                     EnableConditions("BOOLEAN")
+                    cmbConditionBoolean.Text = CType(cColorRule.Value1, String)
                     txtDateTo.Text = ""
                     txtValue1.Text = cColorRule.Value1
                     TxtValue2.Text = cColorRule.Value1
@@ -244,7 +243,8 @@ Public Class frmRulesOLP
     End Sub
     ''' <summary>
     ''' Returns True when there is nothing to save: the rule is Nothing or IsDirty is False. Returns
-    ''' False only when a typed value fails to convert, after putting focus back on that field.
+    ''' False when a typed value fails to convert, after putting focus back on that field, or when
+    ''' the rules file can't be written.
     ''' Callers treat False as "stay on the current rule".
     ''' </summary>
     Private Function SaveColorRule(ByVal cColor As myGridEXFormatCondition) As Boolean
@@ -294,8 +294,8 @@ Public Class frmRulesOLP
                                 Return False
                             End Try
 
-                            ' twoValues is set only by cmbCondition_SelectedIndexChanged, for
-                            ' Between and NotBetween. Any other operator clears Value2.
+                            ' twoValues is set by cmbCondition_SelectedIndexChanged and LoadColorRule,
+                            ' for Between and NotBetween. Any other operator clears Value2.
                             If twoValues Then
                                 Try
                                     i32Value2 = Convert.ChangeType(TxtValue2.Text.Trim, cColor.Column.Type)
@@ -484,6 +484,7 @@ Public Class frmRulesOLP
             Me.oDataSetRule.WriteXml(TableNameRule, System.Data.XmlWriteMode.WriteSchema)
         Catch ex As Exception
             LogError.Write(ex, "SaveColrRuleTable")
+            Throw
         End Try
     End Sub
 #End Region

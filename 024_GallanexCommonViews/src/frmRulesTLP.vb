@@ -442,19 +442,13 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColorTop, mActiveCondition.FormatStyle.BackColor)
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
-                ' The preview label shows only one style. Bold takes precedence, then italic,
-                ' strikeout and underline.
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                    Me.lblRowsFont.Font = New Font(Me.mActiveCondition.FormatStyle.Font.Name, Me.mActiveCondition.FormatStyle.Font.Size, FontStyle.Bold)
-                ElseIf mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                    Me.lblRowsFont.Font = New Font(Me.mActiveCondition.FormatStyle.Font.Name, Me.mActiveCondition.FormatStyle.Font.Size, FontStyle.Italic)
-                ElseIf mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                    Me.lblRowsFont.Font = New Font(Me.mActiveCondition.FormatStyle.Font.Name, Me.mActiveCondition.FormatStyle.Font.Size, FontStyle.Strikeout)
-                ElseIf mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                    Me.lblRowsFont.Font = New Font(Me.mActiveCondition.FormatStyle.Font.Name, Me.mActiveCondition.FormatStyle.Font.Size, FontStyle.Underline)
-                Else
-                    Me.lblRowsFont.Font = New Font(Me.mActiveCondition.FormatStyle.Font.Name, Me.mActiveCondition.FormatStyle.Font.Size, FontStyle.Regular)
-                End If
+                ' The preview label shows every style the rule sets, e.g. bold and italic together.
+                Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                Me.lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
 
                 Me.lblRowsFont.Text = Me.mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & Me.mActiveCondition.FormatStyle.Font.Name
 

@@ -205,19 +205,13 @@ Public Class frmRulesCVP
 
             SetColorToLabel(lblBkgColor2, cColorRule.FormatStyle.BackColorGradient)
 
-            ' Only the first true flag is applied, checked in the order bold, italic, strikeout,
-            ' underline. A rule that is both bold and italic previews as bold only.
-            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Bold)
-            ElseIf cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Italic)
-            ElseIf cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Strikeout)
-            ElseIf cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Underline)
-            Else
-                lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, FontStyle.Regular)
-            End If
+            ' Every true flag is applied, so a rule that is both bold and italic previews as both.
+            Dim fontStyleToShow As FontStyle = FontStyle.Regular
+            If cColorRule.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+            If cColorRule.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+            If cColorRule.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+            If cColorRule.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+            lblRowsFont.Font = New System.Drawing.Font(cColorRule.FormatStyle.Font.Name, cColorRule.FormatStyle.Font.Size, fontStyleToShow)
             ' For example, "8.25 pt. Tahoma".
             lblRowsFont.Text = cColorRule.FormatStyle.Font.Size.ToString & " pt. " & cColorRule.FormatStyle.Font.Name
 
@@ -366,7 +360,7 @@ Public Class frmRulesCVP
                 ' This check runs after the fields above have been copied into cColor. A rejected
                 ' rule therefore still holds the edited values in memory, and only the file write
                 ' is skipped.
-                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso cColor.Value1.ToString.Trim = String.Empty Then
+                If cColor.ConditionOperator = ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                     MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     txtValue1.Focus()
                     Return False
@@ -545,6 +539,7 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SaveColrRuleTable")
+            Throw
         End Try
     End Sub
 
@@ -903,6 +898,8 @@ Public Class frmRulesCVP
                         IsDirty = False
                         ' The file is rewritten from the remaining rules in AryConditions.
                         Me.SaveColorRuleTable()
+                    Else
+                        jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                     End If
                 End If
             End If

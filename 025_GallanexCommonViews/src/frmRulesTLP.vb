@@ -456,19 +456,13 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColorTop, mActiveCondition.FormatStyle.BackColor)
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
-                ' The preview shows only one style. Bold wins over italic, italic over strikeout,
-                ' and strikeout over underline.
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Bold)
-                ElseIf mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Italic)
-                ElseIf mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Strikeout)
-                ElseIf mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Underline)
-                Else
-                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, FontStyle.Regular)
-                End If
+                ' The preview shows every style the rule sets, e.g. bold and italic together.
+                Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
                 ' For example, "8.25 pt. Tahoma".
                 lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
 
