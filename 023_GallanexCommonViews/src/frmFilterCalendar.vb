@@ -454,6 +454,7 @@ Public Class frmFilterCalendar
                 cboOperator.Enabled = False
             Else
                 txtValue1.Enabled = True
+                txtValue2.Enabled = True
                 cboOperator.Enabled = True
             End If
         Catch ex As Exception

@@ -89,7 +89,7 @@ Public Class frmFilterCalendar
 
     ''' <summary>
     ''' Loads the lists and shows the schedule's current filter. Grid and Schedule must be set
-    ''' first. Any exception ends the fill without logging, and later controls keep their designer
+    ''' first. Any exception is logged and ends the fill, and later controls keep their designer
     ''' values.
     ''' </summary>
     Public Sub frmFilterFill()
@@ -192,7 +192,7 @@ Public Class frmFilterCalendar
             AddHandler chkShowFilterPanel.CheckedChanged, AddressOf chkShowFilterPanel_CheckedChanged
 
         Catch ex As Exception
-
+            LogError.Write(ex, "frmFilterFill")
         End Try
     End Sub
 
@@ -368,8 +368,9 @@ Public Class frmFilterCalendar
 
                 Gallanex.Common.Classes.Activities.SyncColumnsInGridex("ScheduledWith", Me.usrViewCalendar.GridExTaskList)
 
-                ' This branch does not call RetrieveFields. With an empty Fields collection it
-                ' builds nothing, and fc stays the empty condition created above.
+                m_Schedule.RetrieveFields()
+                ' With an empty Fields collection this branch builds nothing, and fc stays the
+                ' empty condition created above.
                 If Me.m_Schedule.Fields.Count <> 0 Then
                     fc = New Janus.Windows.Schedule.ScheduleFilterCondition(Me.m_Schedule.Fields("ScheduledWith"), Janus.Windows.Schedule.ConditionOperator.Contains, Me.uiMCboContacts.Value.ToString.Trim, "STATIC:CONTACTS")
 
@@ -424,10 +425,10 @@ Public Class frmFilterCalendar
                     Value1 = ParseText(txtValue1.Text, Column)
                     Value2 = Nothing
 
-                    If txtValue2.Enabled Then
+                    If txtValue2.Enabled AndAlso Me.twoValues Then
                         Value2 = ParseText(Me.txtValue2.Text, Column)
                     Else
-                        ' With the second box disabled, Value2 is an empty string, not Nothing.
+                        ' With the second box disabled or hidden, Value2 is an empty string, not Nothing.
                         Value2 = String.Empty
                     End If
 
@@ -532,6 +533,7 @@ Public Class frmFilterCalendar
 
             Else
                 Me.txtValue1.Enabled = True
+                Me.txtValue2.Enabled = True
                 Me.cboOperator.Enabled = True
 
             End If

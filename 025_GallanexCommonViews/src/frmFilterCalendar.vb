@@ -644,14 +644,14 @@ Public Class frmFilterCalendar
     ' ======================================================================
     Private Sub cboColumn0_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboColumn0.SelectedIndexChanged
         Try
-            ' Choosing a field enables only Value1 and the operator; txtValue2 keeps its Enabled
-            ' state.
+            ' Choosing a field enables both values and the operator.
             If CType(CType(sender, ComboBox).SelectedItem, Classes.Objects.ObjectNamed).Name = "(None)" Then
                 txtValue1.Enabled = False
                 txtValue2.Enabled = False
                 cboOperator.Enabled = False
             Else
                 txtValue1.Enabled = True
+                txtValue2.Enabled = True
                 cboOperator.Enabled = True
             End If
         Catch ex As Exception
