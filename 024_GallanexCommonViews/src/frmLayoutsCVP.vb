@@ -94,6 +94,9 @@ Public Class frmLayoutsCVP
 
         If frmAddNewLayout.DialogResult = Windows.Forms.DialogResult.OK And Not frmAddNewLayout.txtLayoutName.Text = "" Then
 
+            mGrid_ScrollBars = mGrid.ScrollBars
+            mGrid_GridLines = mGrid.GridLines
+            mGrid_GridLineStyle = mGrid.GridLineStyle
             ' No source picked or "BaseLayout" picked both start from the base layout file.
             If frmAddNewLayout.ComboBox1.SelectedItem = Nothing Or frmAddNewLayout.ComboBox1.SelectedItem = "BaseLayout" Then 'apply base layout'
                 Call GridExLoadLayouts(PreferencesCVP.PreferenceFolderShared + PreferencesCVP.xmlFileNameBaseLayout, String.Empty, mGrid, usrViewCalendar.HostFramework, Nothing, ACTTableName.Job, Nothing)
@@ -120,6 +123,7 @@ Public Class frmLayoutsCVP
     Private Sub uiBtnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnRemove.Click
         Dim i As Boolean
         Dim Apply As Boolean
+        If ListBox1.SelectedItem Is Nothing Then Exit Sub
         ' The base layout cannot be removed. Instead it is reset by deleting the shared copy and
         ' rebuilding it from the factory file.
         If ListBox1.SelectedItem = "BaseLayout" Then
