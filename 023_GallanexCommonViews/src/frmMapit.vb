@@ -445,7 +445,7 @@ Public Class frmMapit
             Next
             If str = String.Empty Then str = frmaddr
 
-            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str))
+            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str.Replace("#", "%23").Replace("&", "%26")))
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Unable to Retrieve Map")
@@ -465,7 +465,7 @@ Public Class frmMapit
             Next
             If Me.GridExLocations.RowCount = 0 AndAlso strEnd <> String.Empty Then str = str & " " & "to:" & strEnd
 
-            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str))
+            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?output=classic&q={0}", str.Replace("#", "%23").Replace("&", "%26")))
             Return True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Unable to Retrieve Map")
@@ -625,7 +625,7 @@ Public Class frmMapit
 
                     ' This maps only the clicked row's own address parts and does not change the
                     ' start or end text boxes.
-                    Me.MapIt(Me.GridExLocations.GetRow.DataRow.Item("Street"), Me.GridExLocations.GetRow.DataRow.Item("City"), Me.GridExLocations.GetRow.DataRow.Item("State"), Me.GridExLocations.GetRow.DataRow.Item("Zip"), Me.GridExLocations.GetRow.DataRow.Item("Country"))
+                    Me.MapIt(Me.GridExLocations.GetRow.DataRow.Item("Street").ToString(), Me.GridExLocations.GetRow.DataRow.Item("City").ToString(), Me.GridExLocations.GetRow.DataRow.Item("State").ToString(), Me.GridExLocations.GetRow.DataRow.Item("Zip").ToString(), Me.GridExLocations.GetRow.DataRow.Item("Country").ToString())
                     Exit Select
                 Case "DriveIt".ToUpper
 

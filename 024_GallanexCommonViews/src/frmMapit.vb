@@ -144,7 +144,7 @@ Public Class frmMapit
             Return
         End If
         ' DriveIt here also ignores its arguments and routes from the Start box through every grid
-        ' row.
+        ' row to the End box.
         DriveIt(Me.TextBoxCommandStart.TextBox.Text, Me.TextBoxCommandEnd.TextBox.Text)
 
     End Sub
@@ -408,11 +408,11 @@ Public Class frmMapit
             Dim strAddress As String = String.Empty
             ' Builds "from:<start> to:<row 1> to:<row 2> ..." in grid row index order. frmaddr and
             ' toaddr are not read. With no rows, the query holds only the start.
-            strAddress = "from:" & Me.TextBoxCommandStart.TextBox.Text
+            strAddress = "from:" & Uri.EscapeDataString(Me.TextBoxCommandStart.TextBox.Text)
             For i As Integer = 0 To (Me.GridExLocations.RowCount - 1)
                 ' Each stop is read again from the row's contact object, not from the grid's
                 ' Street or City columns. A contact whose read fails adds an empty " to:".
-                strAddress &= " to:" & GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact"))
+                strAddress &= " to:" & Uri.EscapeDataString(GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact")))
             Next
 
             WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", strAddress))
@@ -430,12 +430,15 @@ Public Class frmMapit
                              ByVal strEnd As String) As Boolean
         Try
             Dim strAddress As String = String.Empty
-            ' Same query as the 2-argument MapIt. strStart and strEnd are not read, and the End
-            ' box is not part of the query.
-            strAddress = "from:" & Me.TextBoxCommandStart.TextBox.Text
+            ' Same query as the 2-argument MapIt, followed by the End box when it is filled.
+            ' strStart and strEnd are not read.
+            strAddress = "from:" & Uri.EscapeDataString(Me.TextBoxCommandStart.TextBox.Text)
             For i As Integer = 0 To (Me.GridExLocations.RowCount - 1)
-                strAddress &= " to:" & GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact"))
+                strAddress &= " to:" & Uri.EscapeDataString(GetContactAddress(Me.GridExLocations.GetRow(i).DataRow.Row.Item("ACTContact")))
             Next
+            If Me.TextBoxCommandEnd.TextBox.Text <> String.Empty Then
+                strAddress &= " to:" & Uri.EscapeDataString(Me.TextBoxCommandEnd.TextBox.Text)
+            End If
 
             WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", strAddress))
             Return True
@@ -607,9 +610,8 @@ Public Class frmMapit
             ' Column keys are compared case-insensitively.
             Select Case e.Column.Key.ToUpper
                 Case "MapIt".ToUpper
-                    ' A DBNull field in the row fails the String conversion, and the error goes to
-                    ' the log.
-                    MapIt(Me.GridExLocations.GetRow.DataRow("Street"), Me.GridExLocations.GetRow.DataRow("City"), Me.GridExLocations.GetRow.DataRow("State"), Me.GridExLocations.GetRow.DataRow("Zip"), Me.GridExLocations.GetRow.DataRow("Country"))
+                    ' A DBNull field in the row is passed as an empty string.
+                    MapIt(Me.GridExLocations.GetRow.DataRow("Street").ToString(), Me.GridExLocations.GetRow.DataRow("City").ToString(), Me.GridExLocations.GetRow.DataRow("State").ToString(), Me.GridExLocations.GetRow.DataRow("Zip").ToString(), Me.GridExLocations.GetRow.DataRow("Country").ToString())
                 Case "DriveIt".ToUpper
 
                 Case "MoveDown".ToUpper

@@ -469,7 +469,7 @@ Public Class frmMapit
                     Adress = Adress + " to:" + GetContactAddress(GridExLocations.GetRow(urk).DataRow.Row.Item("ACTContact"))
                 Next
 
-                WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", Adress))
+                WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", Adress.Replace("#", "%23").Replace("&", "%26")))
 
 
             End If
@@ -504,7 +504,7 @@ Public Class frmMapit
                     Adress = Adress + " to:" + GetContactAddress(GridExLocations.GetRow(urk).DataRow.Row.Item("ACTContact"))
                 Next
                 If GridExLocations.RowCount = 0 AndAlso strEnd <> String.Empty Then Adress = Adress + " to:" + strEnd
-                WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", Adress))
+                WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", Adress.Replace("#", "%23").Replace("&", "%26")))
             End If
 
             bSuccess = True
@@ -666,7 +666,7 @@ Public Class frmMapit
                 Case "MapIt".ToUpper
                     ' Maps only the clicked row's own address parts, through the five-part
                     ' overload.
-                    MapIt(GridExLocations.GetRow.DataRow.item("Street"), GridExLocations.GetRow.DataRow.item("City"), GridExLocations.GetRow.DataRow.item("State"), GridExLocations.GetRow.DataRow.item("Zip"), GridExLocations.GetRow.DataRow.item("Country"))
+                    MapIt(GridExLocations.GetRow.DataRow.item("Street").ToString(), GridExLocations.GetRow.DataRow.item("City").ToString(), GridExLocations.GetRow.DataRow.item("State").ToString(), GridExLocations.GetRow.DataRow.item("Zip").ToString(), GridExLocations.GetRow.DataRow.item("Country").ToString())
                 Case "DriveIt".ToUpper
                 Case "MoveDown".ToUpper
                     ' Orders run 1 to RowCount with no gaps, so moving down is valid only while
