@@ -212,57 +212,57 @@ Partial Public Class UsrViewCalendar
             ' The picker lists contacts by last name, then first name.
             sortCriteria = New Act.Shared.Collections.SortCriteria() {New Act.Shared.Collections.SortCriteria(idxname, ComponentModel.ListSortDirection.Ascending), New Act.Shared.Collections.SortCriteria(idxfname, ComponentModel.ListSortDirection.Ascending)}
             Using dialog As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), contactlist)
-            dialog.SelectedContactRequired = True
-            dialog.Text = "Select " & Preferences.GetValue("ACT.Entity.Contact.Text")
+                dialog.SelectedContactRequired = True
+                dialog.Text = "Select " & Preferences.GetValue("ACT.Entity.Contact.Text")
 
-            ' This combo is added to the picker at a fixed spot. Index 0 replaces the linked
-            ' records, index 1 appends to them, and the default is replace.
-            Dim cb As New ComboBox
-            cb.DropDownStyle = ComboBoxStyle.DropDownList
-            cb.Items.Add("Replace " & Preferences.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
-            cb.Items.Add("Append " & Preferences.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
-            dialog.Controls.Add(cb)
-            cb.Location = New Point(341, 92)
-            cb.Size = New Size(271, 21)
-            cb.SelectedIndex = 0
+                ' This combo is added to the picker at a fixed spot. Index 0 replaces the linked
+                ' records, index 1 appends to them, and the default is replace.
+                Dim cb As New ComboBox
+                cb.DropDownStyle = ComboBoxStyle.DropDownList
+                cb.Items.Add("Replace " & Preferences.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
+                cb.Items.Add("Append " & Preferences.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
+                dialog.Controls.Add(cb)
+                cb.Location = New Point(341, 92)
+                cb.Size = New Size(271, 21)
+                cb.SelectedIndex = 0
 
-            If dialog.ShowDialog() = DialogResult.OK Then
-                ' OK with nothing picked changes nothing, so replace can never leave the
-                ' appointment with no contacts through this path.
-                If dialog.SelectedContacts.Count = 0 Then
-                    MessageBox.Show("You must select at least one " & Preferences.GetValue("ACT.Entity.Contact.Text") & ".", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Else
-                    Dim tmpCurrentCursor As Cursor = Cursor.Current
-                    Cursor.Current = Cursors.WaitCursor
-                    ' Appointments whose Tag is not an Activity are skipped silently, but the
-                    ' calendar is still redrawn.
-                    If TypeOf (Schedule1.SelectedAppointments(0).Tag) Is Activity Then
-                        Dim OActivity As Activity = Nothing
-                        OActivity = CType(Schedule1.SelectedAppointments(0).Tag, Activity)
+                If dialog.ShowDialog() = DialogResult.OK Then
+                    ' OK with nothing picked changes nothing, so replace can never leave the
+                    ' appointment with no contacts through this path.
+                    If dialog.SelectedContacts.Count = 0 Then
+                        MessageBox.Show("You must select at least one " & Preferences.GetValue("ACT.Entity.Contact.Text") & ".", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        Dim tmpCurrentCursor As Cursor = Cursor.Current
+                        Cursor.Current = Cursors.WaitCursor
+                        ' Appointments whose Tag is not an Activity are skipped silently, but the
+                        ' calendar is still redrawn.
+                        If TypeOf (Schedule1.SelectedAppointments(0).Tag) Is Activity Then
+                            Dim OActivity As Activity = Nothing
+                            OActivity = CType(Schedule1.SelectedAppointments(0).Tag, Activity)
 
-                        If OActivity IsNot Nothing Then
-                            If cb.SelectedIndex = 0 Then
-                                ' Replace clears the existing contacts before adding. Append
-                                ' adds to whatever is already linked.
-                                OActivity.ActivityContacts.Clear()
-                                For Each contact As Act.Framework.Contacts.Contact In dialog.SelectedContacts
-                                    OActivity.ActivityContacts.Add(contact)
-                                Next
-                            Else
-                                For Each contact As Act.Framework.Contacts.Contact In dialog.SelectedContacts
-                                    OActivity.ActivityContacts.Add(contact)
-                                Next
+                            If OActivity IsNot Nothing Then
+                                If cb.SelectedIndex = 0 Then
+                                    ' Replace clears the existing contacts before adding. Append
+                                    ' adds to whatever is already linked.
+                                    OActivity.ActivityContacts.Clear()
+                                    For Each contact As Act.Framework.Contacts.Contact In dialog.SelectedContacts
+                                        OActivity.ActivityContacts.Add(contact)
+                                    Next
+                                Else
+                                    For Each contact As Act.Framework.Contacts.Contact In dialog.SelectedContacts
+                                        OActivity.ActivityContacts.Add(contact)
+                                    Next
+                                End If
+                                ' Update persists the changed links. Until it runs, the edits
+                                ' exist only on the in-memory activity.
+                                OActivity.Update()
                             End If
-                            ' Update persists the changed links. Until it runs, the edits
-                            ' exist only on the in-memory activity.
-                            OActivity.Update()
                         End If
+                        ' The previous cursor is restored before the redraw.
+                        Cursor.Current = tmpCurrentCursor
+                        RefreshCalendar()
                     End If
-                    ' The previous cursor is restored before the redraw.
-                    Cursor.Current = tmpCurrentCursor
-                    RefreshCalendar()
                 End If
-            End If
             End Using
         Catch ex As Exception
             LogError.Write(ex, "AttachToContacts")
@@ -280,66 +280,66 @@ Partial Public Class UsrViewCalendar
             Dim selectedCompanies As CompanyList = Schedule1.SelectedAppointments.Item(0).Tag.GetCompanies()
 
             Using frm As New frmSelectGroupCompany(HostFramework, "Companies")
-            frm.SelectedCompanies = selectedCompanies
-            frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-            Dim cb As New ComboBox
-            cb.DropDownStyle = ComboBoxStyle.DropDownList
-            cb.Items.Add("Replace " & Preferences.GetValue("ACT.Entity.Company.Text") & " in selected rows")
-            cb.Items.Add("Append " & Preferences.GetValue("ACT.Entity.Company.Text") & " to selected rows")
-            frm.Controls.Add(cb)
-            cb.Location = New Point(95, 2)
-            cb.Size = New Size(271, 21)
-            cb.SelectedIndex = 0
-            If frm.ShowDialog() = DialogResult.OK Then
-                ' As with contacts, an empty pick shows a message and leaves the companies as
-                ' they are.
-                If frm.SelectedCompanies.Count = 0 Then
-                    MessageBox.Show("You must select at least one " & Preferences.GetValue("ACT.Entity.Company.Text") & ".", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Else
-                    Dim tmpCurrentCursor As Cursor = Cursor.Current
-                    Cursor.Current = Cursors.WaitCursor
-                    If TypeOf (Schedule1.SelectedAppointments(0).Tag) Is Activity Then
-                        Dim OActivity As Activity = Nothing
-                        OActivity = CType(Schedule1.SelectedAppointments(0).Tag, Activity)
+                frm.SelectedCompanies = selectedCompanies
+                frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                Dim cb As New ComboBox
+                cb.DropDownStyle = ComboBoxStyle.DropDownList
+                cb.Items.Add("Replace " & Preferences.GetValue("ACT.Entity.Company.Text") & " in selected rows")
+                cb.Items.Add("Append " & Preferences.GetValue("ACT.Entity.Company.Text") & " to selected rows")
+                frm.Controls.Add(cb)
+                cb.Location = New Point(95, 2)
+                cb.Size = New Size(271, 21)
+                cb.SelectedIndex = 0
+                If frm.ShowDialog() = DialogResult.OK Then
+                    ' As with contacts, an empty pick shows a message and leaves the companies as
+                    ' they are.
+                    If frm.SelectedCompanies.Count = 0 Then
+                        MessageBox.Show("You must select at least one " & Preferences.GetValue("ACT.Entity.Company.Text") & ".", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        Dim tmpCurrentCursor As Cursor = Cursor.Current
+                        Cursor.Current = Cursors.WaitCursor
+                        If TypeOf (Schedule1.SelectedAppointments(0).Tag) Is Activity Then
+                            Dim OActivity As Activity = Nothing
+                            OActivity = CType(Schedule1.SelectedAppointments(0).Tag, Activity)
 
-                        If OActivity IsNot Nothing Then
-                            ' Replace hands over the picked list as is. Append rebuilds a list
-                            ' from the combined IDs.
-                            If cb.SelectedIndex = 0 Then
-                                OActivity.SetCompanies(frm.SelectedCompanies)
-                            Else
-                                Dim comCount As Integer = 0
-                                ' The ID array holds the existing companies first, then the
-                                ' picked ones. For example, 2 attached and 3 picked gives 5
-                                ' slots: indexes 0-1 for the existing companies and 2-4 for
-                                ' the new ones. A company that is both attached and picked
-                                ' appears twice.
-                                comCount = OActivity.GetCompanies.Count + frm.SelectedCompanies.Count
-                                Dim ids(comCount - 1) As Guid
-                                Dim cnt As Integer = 0
-                                ' GetCompanies is called again here, so it must return the
-                                ' same count as in the sizing step. Otherwise cnt runs past or
-                                ' short of the array.
-                                For Each company As Company In OActivity.GetCompanies
-                                    ids(cnt) = company.ID
-                                    cnt = cnt + 1
-                                Next
+                            If OActivity IsNot Nothing Then
+                                ' Replace hands over the picked list as is. Append rebuilds a list
+                                ' from the combined IDs.
+                                If cb.SelectedIndex = 0 Then
+                                    OActivity.SetCompanies(frm.SelectedCompanies)
+                                Else
+                                    Dim comCount As Integer = 0
+                                    ' The ID array holds the existing companies first, then the
+                                    ' picked ones. For example, 2 attached and 3 picked gives 5
+                                    ' slots: indexes 0-1 for the existing companies and 2-4 for
+                                    ' the new ones. A company that is both attached and picked
+                                    ' appears twice.
+                                    comCount = OActivity.GetCompanies.Count + frm.SelectedCompanies.Count
+                                    Dim ids(comCount - 1) As Guid
+                                    Dim cnt As Integer = 0
+                                    ' GetCompanies is called again here, so it must return the
+                                    ' same count as in the sizing step. Otherwise cnt runs past or
+                                    ' short of the array.
+                                    For Each company As Company In OActivity.GetCompanies
+                                        ids(cnt) = company.ID
+                                        cnt = cnt + 1
+                                    Next
 
-                                For Each company As Company In frm.SelectedCompanies
-                                    ids(cnt) = company.ID
-                                    cnt = cnt + 1
-                                Next
+                                    For Each company As Company In frm.SelectedCompanies
+                                        ids(cnt) = company.ID
+                                        cnt = cnt + 1
+                                    Next
 
-                                Dim newSelectedCompanies As CompanyList = HostFramework.Companies.GetCompaniesByID(Nothing, ids)
-                                OActivity.SetCompanies(newSelectedCompanies)
+                                    Dim newSelectedCompanies As CompanyList = HostFramework.Companies.GetCompaniesByID(Nothing, ids)
+                                    OActivity.SetCompanies(newSelectedCompanies)
+                                End If
+                                OActivity.Update()
                             End If
-                            OActivity.Update()
                         End If
+                        Cursor.Current = tmpCurrentCursor
+                        RefreshCalendar()
                     End If
-                    Cursor.Current = tmpCurrentCursor
-                    RefreshCalendar()
                 End If
-            End If
             End Using
 
         Catch ex As Exception

@@ -190,68 +190,68 @@ Partial Public Class usrViewGeneric
 
                     ' Create a new windows for the new entity.
                     Using oDialogPrintEntity As New frmDialogPrintEntity(HostApplication, HostFramework, _
-                                                                       EntityViewMode, EntityTabMode, HostTableName, _
-                                                                       String.Empty, Nothing, _
-                                                                       oCurrentEntity, EntityManager, oParentItem, oParentManager, EntityList, EntityManager, _
-                                                                       oCurrentActivity, oCurrentOpp, oCurrentContact, oCurrentCompany, oCurrentGroup, _
-                                                                       Preferences, PreferencesEntity, _
-                                                                       CreateTypeDefault, RowCount, Count, oWord)
+                                                                           EntityViewMode, EntityTabMode, HostTableName, _
+                                                                           String.Empty, Nothing, _
+                                                                           oCurrentEntity, EntityManager, oParentItem, oParentManager, EntityList, EntityManager, _
+                                                                           oCurrentActivity, oCurrentOpp, oCurrentContact, oCurrentCompany, oCurrentGroup, _
+                                                                           Preferences, PreferencesEntity, _
+                                                                           CreateTypeDefault, RowCount, Count, oWord)
 
-                    'if this is the first row then test the seeting for all other rows
-                    If Count = 1 Then
-                        If oDialogPrintEntity.ShowDialog(HostApplication) = DialogResult.OK Then
-                            bUseSettingForAllRows = oDialogPrintEntity.UseSettingForAllRows
-                        Else
-                            Exit For
-                        End If
-                    Else    'skip this if user has requested this setting used for all other rows
-                        If bUseSettingForAllRows = False Then
-                            ' This is reached only when "use for all rows" was not chosen.
-                            ' Cancelling any later dialog stops the loop, but rows already
-                            ' printed stay printed.
-                            If oDialogPrintEntity.ShowDialog = DialogResult.OK Then
-
+                        'if this is the first row then test the seeting for all other rows
+                        If Count = 1 Then
+                            If oDialogPrintEntity.ShowDialog(HostApplication) = DialogResult.OK Then
+                                bUseSettingForAllRows = oDialogPrintEntity.UseSettingForAllRows
                             Else
                                 Exit For
                             End If
-                        End If
-                    End If
+                        Else    'skip this if user has requested this setting used for all other rows
+                            If bUseSettingForAllRows = False Then
+                                ' This is reached only when "use for all rows" was not chosen.
+                                ' Cancelling any later dialog stops the loop, but rows already
+                                ' printed stay printed.
+                                If oDialogPrintEntity.ShowDialog = DialogResult.OK Then
 
-                    ' Failures while printing a single row are swallowed, so one bad row does
-                    ' not stop the remaining rows.
-                    Try
-
-                        'progress bar
-                        If oProgressBar Is Nothing Then
-                            oProgressBar = New frmProgressBar
-                            oProgressBar.Text = "Impact Suite: Merging"
-                            oProgressBar.Visible = True
-                            oProgressBar.ProgressBar1.Value = 0
-                            oProgressBar.ProgressBar1.Maximum = usrGridExGeneric.GridEX.SelectedItems.Count
-                            oProgressBar.Show()
-                            oProgressBar.Refresh()
-                        End If
-                        If Not oProgressBar Is Nothing Then
-
-                            If oProgressBar.Visible = True Then
-                                ' The title shows the contact's name only when a contact was
-                                ' resolved for this row. Otherwise it keeps the previous
-                                ' title.
-                                If Not oCurrentContact Is Nothing Then
-                                    oProgressBar.Text = "Impact Suite: Merging " & oCurrentContact.FullName
+                                Else
+                                    Exit For
                                 End If
-
-                                oProgressBar.ProgressBar1.PerformStep()
                             End If
                         End If
 
-                        ' When "use for all rows" was chosen, this prints with a dialog that
-                        ' was never shown to the user.
-                        oDialogPrintEntity.PrintDocument()
+                        ' Failures while printing a single row are swallowed, so one bad row does
+                        ' not stop the remaining rows.
+                        Try
 
-                    Catch ex As System.Exception
-                        'Do nothing
-                    End Try
+                            'progress bar
+                            If oProgressBar Is Nothing Then
+                                oProgressBar = New frmProgressBar
+                                oProgressBar.Text = "Impact Suite: Merging"
+                                oProgressBar.Visible = True
+                                oProgressBar.ProgressBar1.Value = 0
+                                oProgressBar.ProgressBar1.Maximum = usrGridExGeneric.GridEX.SelectedItems.Count
+                                oProgressBar.Show()
+                                oProgressBar.Refresh()
+                            End If
+                            If Not oProgressBar Is Nothing Then
+
+                                If oProgressBar.Visible = True Then
+                                    ' The title shows the contact's name only when a contact was
+                                    ' resolved for this row. Otherwise it keeps the previous
+                                    ' title.
+                                    If Not oCurrentContact Is Nothing Then
+                                        oProgressBar.Text = "Impact Suite: Merging " & oCurrentContact.FullName
+                                    End If
+
+                                    oProgressBar.ProgressBar1.PerformStep()
+                                End If
+                            End If
+
+                            ' When "use for all rows" was chosen, this prints with a dialog that
+                            ' was never shown to the user.
+                            oDialogPrintEntity.PrintDocument()
+
+                        Catch ex As System.Exception
+                            'Do nothing
+                        End Try
 
                     End Using
                 Next

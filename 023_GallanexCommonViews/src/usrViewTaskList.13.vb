@@ -56,14 +56,14 @@ Partial Public Class UsrViewTaskList
 
                 Using mCalendars As New frmDateRange(Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeEnd")))
 
-                If mCalendars.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    ' The dates are read through the frmDateRange type, not the mCalendars
-                    ' instance. They are saved as short date strings, so they parse back only
-                    ' under the same culture.
-                    PreferencesTLP.SetValue("CurrentDateRangeStart", frmDateRange.Calendar1SelectedDate.ToShortDateString())
-                    PreferencesTLP.SetValue("CurrentDateRangeEnd", frmDateRange.Calendar2SelectedDate.ToShortDateString())
-                    RefreshTaskListPlus()
-                End If
+                    If mCalendars.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        ' The dates are read through the frmDateRange type, not the mCalendars
+                        ' instance. They are saved as short date strings, so they parse back only
+                        ' under the same culture.
+                        PreferencesTLP.SetValue("CurrentDateRangeStart", frmDateRange.Calendar1SelectedDate.ToShortDateString())
+                        PreferencesTLP.SetValue("CurrentDateRangeEnd", frmDateRange.Calendar2SelectedDate.ToShortDateString())
+                        RefreshTaskListPlus()
+                    End If
                 End Using
 
             End If

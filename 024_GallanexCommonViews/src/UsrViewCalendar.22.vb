@@ -362,76 +362,76 @@ Partial Public Class UsrViewCalendar
 
       Using SelectContactDialog As New ContactPickerDialog(Me.HostApplication, Me.HostFramework.Contacts.GetContacts(sort1), selectedContacts)
 
-      ' Set up the dialog.
-      SelectContactDialog.SelectedContactRequired = True
-      SelectContactDialog.Text = "Select " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text")
+          ' Set up the dialog.
+          SelectContactDialog.SelectedContactRequired = True
+          SelectContactDialog.Text = "Select " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text")
 
-      ' Add a ComboBox item to the form to select whether replace or append is wanted.
-      Dim combo As New ComboBox
-      combo.DropDownStyle = ComboBoxStyle.DropDownList
-      combo.Items.Add("Replace " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
-      combo.Items.Add("Append " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
-      SelectContactDialog.Controls.Add(combo)
-      ' The combo is placed at fixed pixel coordinates inside the host dialog.
-      combo.Location = New Point(341, 92)
-      combo.Size = New Size(271, 21)
-      ' Item order matters: index 0 is Replace and index 1 is Append, and the handling below tests
-      ' for index 0. Replace is the default.
-      combo.SelectedIndex = 0
+          ' Add a ComboBox item to the form to select whether replace or append is wanted.
+          Dim combo As New ComboBox
+          combo.DropDownStyle = ComboBoxStyle.DropDownList
+          combo.Items.Add("Replace " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
+          combo.Items.Add("Append " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
+          SelectContactDialog.Controls.Add(combo)
+          ' The combo is placed at fixed pixel coordinates inside the host dialog.
+          combo.Location = New Point(341, 92)
+          combo.Size = New Size(271, 21)
+          ' Item order matters: index 0 is Replace and index 1 is Append, and the handling below tests
+          ' for index 0. Replace is the default.
+          combo.SelectedIndex = 0
 
-      ' Show the dialog and get the selected contact(s).
-      If SelectContactDialog.ShowDialog = DialogResult.OK Then
+          ' Show the dialog and get the selected contact(s).
+          If SelectContactDialog.ShowDialog = DialogResult.OK Then
 
-        ' Exiting here leaves the activity unchanged, and the cursor has not been switched yet.
-        If SelectContactDialog.SelectedContacts.Count = 0 Then
-          MessageBox.Show("You must select at least one " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
-          Exit Sub
-        End If
-
-        Dim cursor1 As Cursor = Cursor.Current
-        Cursor.Current = Cursors.WaitCursor
-
-        ' Attach the Contacts to the selected appointment.
-        If TypeOf Schedule1.SelectedAppointments(0).Tag Is Act.Framework.Activities.Activity Then
-          Dim oActivity As Activity = Nothing
-          oActivity = Schedule1.SelectedAppointments(0).Tag
-
-
-          If Not oActivity Is Nothing Then
-
-
-            ' Replace clears the existing contacts and then adds the selection. Append only adds.
-            If combo.SelectedIndex = 0 Then
-              ' Replace Selected Contacts
-
-              oActivity.ActivityContacts.Clear()
-
-              For Each tContact As Contact In SelectContactDialog.SelectedContacts
-
-                oActivity.ActivityContacts.Add(tContact)
-
-              Next
-
-            Else
-              ' Append Selected Contacts
-              For Each tContact As Contact In SelectContactDialog.SelectedContacts
-
-                oActivity.ActivityContacts.Add(tContact)
-
-              Next
-
+            ' Exiting here leaves the activity unchanged, and the cursor has not been switched yet.
+            If SelectContactDialog.SelectedContacts.Count = 0 Then
+              MessageBox.Show("You must select at least one " & Preferences_Impact.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+              Exit Sub
             End If
 
-            ' Both paths are saved by this one Update call.
-            oActivity.Update()
+            Dim cursor1 As Cursor = Cursor.Current
+            Cursor.Current = Cursors.WaitCursor
+
+            ' Attach the Contacts to the selected appointment.
+            If TypeOf Schedule1.SelectedAppointments(0).Tag Is Act.Framework.Activities.Activity Then
+              Dim oActivity As Activity = Nothing
+              oActivity = Schedule1.SelectedAppointments(0).Tag
 
 
+              If Not oActivity Is Nothing Then
+
+
+                ' Replace clears the existing contacts and then adds the selection. Append only adds.
+                If combo.SelectedIndex = 0 Then
+                  ' Replace Selected Contacts
+
+                  oActivity.ActivityContacts.Clear()
+
+                  For Each tContact As Contact In SelectContactDialog.SelectedContacts
+
+                    oActivity.ActivityContacts.Add(tContact)
+
+                  Next
+
+                Else
+                  ' Append Selected Contacts
+                  For Each tContact As Contact In SelectContactDialog.SelectedContacts
+
+                    oActivity.ActivityContacts.Add(tContact)
+
+                  Next
+
+                End If
+
+                ' Both paths are saved by this one Update call.
+                oActivity.Update()
+
+
+              End If
+            End If
+
+            Cursor.Current = cursor1
+            Me.RefreshCalendar()
           End If
-        End If
-
-        Cursor.Current = cursor1
-        Me.RefreshCalendar()
-      End If
       End Using
     Catch ex As Exception
       LogError.Write(ex, "AttachToContacts")
@@ -457,85 +457,85 @@ Partial Public Class UsrViewCalendar
 
       '' Create an instance of the form.
       Using frmcompanySelection As New frmSelectGroupCompany(HostFramework, "Companies")
-      '' Set the SelectedCompanies property to the companies of the appointment.
-      frmcompanySelection.SelectedCompanies = selectedCompanies
-      frmcompanySelection.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+          '' Set the SelectedCompanies property to the companies of the appointment.
+          frmcompanySelection.SelectedCompanies = selectedCompanies
+          frmcompanySelection.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
 
 
-      ''Add Combo to the Company Selection Dialog so that the user has the option of either replacing the companies selected or appending them to the selected companies
-      Dim combo As New ComboBox
-      combo.DropDownStyle = ComboBoxStyle.DropDownList
-      combo.Items.Add("Replace " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & " in selected rows")
-      combo.Items.Add("Append " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & " to selected rows")
-      frmcompanySelection.Controls.Add(combo)
-      ' The combo is placed at fixed pixel coordinates inside the company form, with index 0
-      ' meaning Replace.
-      combo.Location = New Point(95, 2)
-      combo.Size = New Size(271, 21)
-      combo.SelectedIndex = 0
+          ''Add Combo to the Company Selection Dialog so that the user has the option of either replacing the companies selected or appending them to the selected companies
+          Dim combo As New ComboBox
+          combo.DropDownStyle = ComboBoxStyle.DropDownList
+          combo.Items.Add("Replace " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & " in selected rows")
+          combo.Items.Add("Append " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & " to selected rows")
+          frmcompanySelection.Controls.Add(combo)
+          ' The combo is placed at fixed pixel coordinates inside the company form, with index 0
+          ' meaning Replace.
+          combo.Location = New Point(95, 2)
+          combo.Size = New Size(271, 21)
+          combo.SelectedIndex = 0
 
-      '' Determine if the user clicked OK on the form.
-      If frmcompanySelection.ShowDialog() = DialogResult.OK Then
+          '' Determine if the user clicked OK on the form.
+          If frmcompanySelection.ShowDialog() = DialogResult.OK Then
 
-        ' Exiting here leaves the activity unchanged, and the cursor has not been switched yet.
-        If frmcompanySelection.SelectedCompanies.Count = 0 Then
-          MessageBox.Show("You must select at least one " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
-          Exit Sub
-        End If
-
-        Dim preCursor As Cursor = Cursor.Current
-        Cursor.Current = Cursors.WaitCursor
-
-
-        ' Attach the Companies to the selected appointment.
-        If TypeOf Schedule1.SelectedAppointments(0).Tag Is Act.Framework.Activities.Activity Then
-          Dim oActivity As Activity = Nothing
-          oActivity = Schedule1.SelectedAppointments(0).Tag
-
-          If Not oActivity Is Nothing Then
-
-            If combo.SelectedIndex = 0 Then
-
-              ' Replace sets exactly the companies chosen in the form.
-              oActivity.SetCompanies(frmcompanySelection.SelectedCompanies)
-            Else
-              '' Append the selected Companies to the existing collection of companies.
-              Dim addedCompanies As CompanyList
-              Dim addedCompanyCount As Integer = 0
-              ' The array is sized to hold both lists. For example, 2 existing and 3 selected
-              ' companies give 5 slots, indices 0 to 4. A company that is already attached and is
-              ' also selected is kept twice. GetCompanies is called again below, so it must return
-              ' the same count or the index runs past the array.
-              addedCompanyCount = oActivity.GetCompanies.Count + frmcompanySelection.SelectedCompanies.Count
-
-              ' A VB array declaration takes the upper bound, so count minus one gives exactly
-              ' addedCompanyCount elements.
-              Dim addedCompanyIDs(addedCompanyCount - 1) As System.Guid
-              Dim ctr As Integer = 0
-              For Each oldcompany As Act.Framework.Companies.Company In oActivity.GetCompanies
-
-                addedCompanyIDs(ctr) = oldcompany.ID
-                ctr += 1
-
-              Next
-
-              For Each newCompany As Act.Framework.Companies.Company In frmcompanySelection.SelectedCompanies
-
-                addedCompanyIDs(ctr) = newCompany.ID
-                ctr += 1
-              Next
-
-              ' Populate the Company list using the added company ids.
-              addedCompanies = Me.HostFramework.Companies.GetCompaniesByID(Nothing, addedCompanyIDs)
-              oActivity.SetCompanies(addedCompanies)
+            ' Exiting here leaves the activity unchanged, and the cursor has not been switched yet.
+            If frmcompanySelection.SelectedCompanies.Count = 0 Then
+              MessageBox.Show("You must select at least one " & Preferences_Impact.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+              Exit Sub
             End If
-            oActivity.Update()
-          End If
-        End If
 
-        Cursor.Current = preCursor
-        Me.RefreshCalendar()
-      End If
+            Dim preCursor As Cursor = Cursor.Current
+            Cursor.Current = Cursors.WaitCursor
+
+
+            ' Attach the Companies to the selected appointment.
+            If TypeOf Schedule1.SelectedAppointments(0).Tag Is Act.Framework.Activities.Activity Then
+              Dim oActivity As Activity = Nothing
+              oActivity = Schedule1.SelectedAppointments(0).Tag
+
+              If Not oActivity Is Nothing Then
+
+                If combo.SelectedIndex = 0 Then
+
+                  ' Replace sets exactly the companies chosen in the form.
+                  oActivity.SetCompanies(frmcompanySelection.SelectedCompanies)
+                Else
+                  '' Append the selected Companies to the existing collection of companies.
+                  Dim addedCompanies As CompanyList
+                  Dim addedCompanyCount As Integer = 0
+                  ' The array is sized to hold both lists. For example, 2 existing and 3 selected
+                  ' companies give 5 slots, indices 0 to 4. A company that is already attached and is
+                  ' also selected is kept twice. GetCompanies is called again below, so it must return
+                  ' the same count or the index runs past the array.
+                  addedCompanyCount = oActivity.GetCompanies.Count + frmcompanySelection.SelectedCompanies.Count
+
+                  ' A VB array declaration takes the upper bound, so count minus one gives exactly
+                  ' addedCompanyCount elements.
+                  Dim addedCompanyIDs(addedCompanyCount - 1) As System.Guid
+                  Dim ctr As Integer = 0
+                  For Each oldcompany As Act.Framework.Companies.Company In oActivity.GetCompanies
+
+                    addedCompanyIDs(ctr) = oldcompany.ID
+                    ctr += 1
+
+                  Next
+
+                  For Each newCompany As Act.Framework.Companies.Company In frmcompanySelection.SelectedCompanies
+
+                    addedCompanyIDs(ctr) = newCompany.ID
+                    ctr += 1
+                  Next
+
+                  ' Populate the Company list using the added company ids.
+                  addedCompanies = Me.HostFramework.Companies.GetCompaniesByID(Nothing, addedCompanyIDs)
+                  oActivity.SetCompanies(addedCompanies)
+                End If
+                oActivity.Update()
+              End If
+            End If
+
+            Cursor.Current = preCursor
+            Me.RefreshCalendar()
+          End If
       End Using
     Catch ex As Exception
       LogError.Write(ex, "AttachToCompanies")

@@ -194,10 +194,10 @@ Partial Public Class UsrViewOpportunityList
             ' are reloaded, and the list refreshed, only when the dialog returns OK.
             SavePreferences()
             Using oAbout As New Gallanex.Common.Views.frmSettingsOpportunityList(Me.HostApplication, Me.HostFramework, Nothing, GallanexEnumorators.ProductMode.Opportunity, GallanexEnumorators.ApplicationMode.DetailView, String.Empty, String.Empty, GallanexEnumorators.PluginMode.None, Me.PreferencesOLP)
-            If oAbout.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                LoadPreferences()
-                Me.RefreshOpportunityListPlus()
-            End If
+                If oAbout.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    LoadPreferences()
+                    Me.RefreshOpportunityListPlus()
+                End If
             End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
@@ -212,18 +212,18 @@ Partial Public Class UsrViewOpportunityList
     Public Sub OpenFilters()
         Try
             Using oFilter As New Gallanex.Common.Views.frmSelectMultiplesOLP(Me.HostApplication, Me.HostFramework, Me, Me.PreferencesOLP)
-            oFilter.BindGridExArrays()
-            oFilter.ShowDialog()
-            ' When the dialog ends on the same date range row, the list is refreshed here
-            ' directly. On the other branch only the row is assigned and no refresh is called.
-            ' BindSelectors stays True for whichever refresh comes next.
-            If Me.GridEXDateRange.Row = oFilter.GridEX_DateRange.Row Then
-                Me.BindSelectors = True
-                Me.RefreshOpportunityListPlus()
-            Else
-                Me.BindSelectors = True
-                Me.GridEXDateRange.Row = oFilter.GridEX_DateRange.Row
-            End If
+                oFilter.BindGridExArrays()
+                oFilter.ShowDialog()
+                ' When the dialog ends on the same date range row, the list is refreshed here
+                ' directly. On the other branch only the row is assigned and no refresh is called.
+                ' BindSelectors stays True for whichever refresh comes next.
+                If Me.GridEXDateRange.Row = oFilter.GridEX_DateRange.Row Then
+                    Me.BindSelectors = True
+                    Me.RefreshOpportunityListPlus()
+                Else
+                    Me.BindSelectors = True
+                    Me.GridEXDateRange.Row = oFilter.GridEX_DateRange.Row
+                End If
             End Using
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "OpenFilters")

@@ -217,14 +217,14 @@ Partial Public Class UsrViewTaskList
       If Me.GridEXDateRange.SelectedItems(0).GetRow.DataRow.key = "Custom..." Then
 
         Using FrmDateRange As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
-        If FrmDateRange.ShowDialog() = Windows.Forms.DialogResult.OK Then
-          ' Dates are stored as culture-dependent short date strings. They parse back correctly
-          ' only under the same culture.
-          Me.PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
-          Me.PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
-          ' The list refreshes only on OK. Cancel keeps the previous range.
-          Me.RefreshTaskListPlus()
-        End If
+            If FrmDateRange.ShowDialog() = Windows.Forms.DialogResult.OK Then
+              ' Dates are stored as culture-dependent short date strings. They parse back correctly
+              ' only under the same culture.
+              Me.PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
+              Me.PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
+              ' The list refreshes only on OK. Cancel keeps the previous range.
+              Me.RefreshTaskListPlus()
+            End If
         End Using
 
       End If

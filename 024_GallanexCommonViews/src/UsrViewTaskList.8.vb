@@ -319,13 +319,13 @@ Partial Public Class UsrViewTaskList
             Me.SavePreferences()
             Using frm As New Global.Gallanex.Common.Views.frmSettingsTaskList(Me.HostApplication, Me.HostFramework, Me.oDSSubEntities, Global.Gallanex.Common.Utilities.GallanexEnumorators.ProductMode.Dealmaker, Global.Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.TaskList, String.Empty, String.Empty, Me.PreferencesDIT, Nothing, Me.PreferencesTLP)
 
-            ' On OK the lists are rebound from the settings files, then the preferences are
-            ' reloaded and the list is refreshed. On any other result nothing here changes.
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Me.BindSelectorsAll()
-                Me.LoadPreferences()
-                Me.RefreshTaskList()
-            End If
+                ' On OK the lists are rebound from the settings files, then the preferences are
+                ' reloaded and the list is refreshed. On any other result nothing here changes.
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Me.BindSelectorsAll()
+                    Me.LoadPreferences()
+                    Me.RefreshTaskList()
+                End If
             End Using
 
         Catch ex As Exception

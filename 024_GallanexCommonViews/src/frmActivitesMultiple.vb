@@ -116,70 +116,70 @@ Public NotInheritable Class frmActivitesMultiple
                                "Scheduler", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
                 Using f1 As New frmProgressBar
-                f1.Text = "Creating activities"
-                f1.Visible = True
+                    f1.Text = "Creating activities"
+                    f1.Visible = True
 
-                f1.ProgressBar1.Value = 0
-                f1.ProgressBar1.Maximum = HostApplication.ApplicationState.CurrentContactList.Count
+                    f1.ProgressBar1.Value = 0
+                    f1.ProgressBar1.Maximum = HostApplication.ApplicationState.CurrentContactList.Count
 
-                f1.Show()
-                f1.Refresh()
+                    f1.Show()
+                    f1.Refresh()
 
-                Dim i As Integer = 0
-                Dim Activity As ActivityTemplate = Nothing
-                Dim c As Contact
-                Dim user As CalendarDelegateGrantor
+                    Dim i As Integer = 0
+                    Dim Activity As ActivityTemplate = Nothing
+                    Dim c As Contact
+                    Dim user As CalendarDelegateGrantor
 
-                For Each c In HostApplication.ApplicationState.CurrentContactList
-                    f1.ProgressBar1.PerformStep()
-                    f1.ProgressBar1.Invalidate()
-                    ' Lets the progress form repaint while the loop holds the UI thread.
-                    Application.DoEvents()
+                    For Each c In HostApplication.ApplicationState.CurrentContactList
+                        f1.ProgressBar1.PerformStep()
+                        f1.ProgressBar1.Invalidate()
+                        ' Lets the progress form repaint while the loop holds the UI thread.
+                        Application.DoEvents()
 
-                    Dim ContactID As Guid = Nothing
-                    ' Items are the User objects added in PopulateUI, so this is the selected
-                    ' user's ID, used as the accessor id for the organizer lookup.
-                    ContactID = lstUsers.SelectedItems(i).ID
-                    user = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(ContactID)
+                        Dim ContactID As Guid = Nothing
+                        ' Items are the User objects added in PopulateUI, so this is the selected
+                        ' user's ID, used as the accessor id for the organizer lookup.
+                        ContactID = lstUsers.SelectedItems(i).ID
+                        user = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(ContactID)
 
-                    Activity = HostFramework.Activities.CreateActivity(cboTypes.SelectedItem)
+                        Activity = HostFramework.Activities.CreateActivity(cboTypes.SelectedItem)
 
-                    If chkAllDayEvent.Checked Then
-                        Activity.IsTimeless = True
-                        ' All-day events take only the start date, for both start and end.
-                        Activity.StartTime = DateTime.Parse(dtStartDate.Text)
-                        Activity.EndTime = DateTime.Parse(dtStartDate.Text)
-                    Else
-                        Activity.IsTimeless = False
-                        Activity.StartTime = DateTime.Parse(dtStartDate.Text & " " & dtStartTime.Text)
-                        Activity.EndTime = DateTime.Parse(dtEndDate.Text & " " & dtEndTime.Text)
-                    End If
+                        If chkAllDayEvent.Checked Then
+                            Activity.IsTimeless = True
+                            ' All-day events take only the start date, for both start and end.
+                            Activity.StartTime = DateTime.Parse(dtStartDate.Text)
+                            Activity.EndTime = DateTime.Parse(dtStartDate.Text)
+                        Else
+                            Activity.IsTimeless = False
+                            Activity.StartTime = DateTime.Parse(dtStartDate.Text & " " & dtStartTime.Text)
+                            Activity.EndTime = DateTime.Parse(dtEndDate.Text & " " & dtEndTime.Text)
+                        End If
 
-                    Activity.Priority = cboPriorities.SelectedValue
-                    Activity.Details = txtDetails.Text
-                    Activity.Regarding = txtRegarding.Text
-                    Activity.Location = txtLocation.Text
+                        Activity.Priority = cboPriorities.SelectedValue
+                        Activity.Details = txtDetails.Text
+                        Activity.Regarding = txtRegarding.Text
+                        Activity.Location = txtLocation.Text
 
 
-                    Activity.UseAllDayBanner = chkUseBanner.Checked
+                        Activity.UseAllDayBanner = chkUseBanner.Checked
 
-                    ' Each activity is linked to exactly one contact from the lookup.
-                    Activity.ActivityContacts = New ActivityContactCollection(HostFramework.Contacts.GetContactAsContactList(c))
-                    Activity.Organizer = user
+                        ' Each activity is linked to exactly one contact from the lookup.
+                        Activity.ActivityContacts = New ActivityContactCollection(HostFramework.Contacts.GetContactAsContactList(c))
+                        Activity.Organizer = user
 
-                    Activity.IsAlarmed = False
+                        Activity.IsAlarmed = False
 
-                    Activity.Update()
+                        Activity.Update()
 
-                    i += 1
+                        i += 1
 
-                    ' Round-robin over the selected users: with 5 contacts and 2 users, the
-                    ' organizers are users 0, 1, 0, 1, 0.
-                    If i > lstUsers.SelectedItems.Count - 1 Then i = 0
+                        ' Round-robin over the selected users: with 5 contacts and 2 users, the
+                        ' organizers are users 0, 1, 0, 1, 0.
+                        If i > lstUsers.SelectedItems.Count - 1 Then i = 0
 
-                Next
+                    Next
 
-                f1.Close()
+                    f1.Close()
                 End Using
 
                 MessageBox.Show(HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities created.", "Activities", MessageBoxButtons.OK, MessageBoxIcon.Information)

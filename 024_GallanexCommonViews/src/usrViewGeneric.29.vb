@@ -331,54 +331,54 @@ Partial Public Class usrViewGeneric
 
                         '--- Document Merge Window.
                         Using oPrint As New frmDialogPrintEntity(Me.HostFramework, _
-                                                               Me.EntityViewMode, _
-                                                               Me.EntityTabMode, _
-                                                               CStr(Me.HostTableName), _
-                                                               String.Empty, _
-                                                               row.GetRow().DataRow.Row, _
-                                                               oSubEntityDur, _
-                                                               Me.EntityManager, _
-                                                               oParentSubEntityDur, _
-                                                               oSubEntityManager, _
-                                                               Me.EntityList, _
-                                                               Me.EntityManager, _
-                                                               Nothing, _
-                                                               Nothing, _
-                                                               Me.HostApplication.ApplicationState.CurrentContact, _
-                                                               Me.HostApplication.ApplicationState.CurrentCompany, _
-                                                               Me.HostApplication.ApplicationState.CurrentGroup, _
-                                                               Me.Preferences, _
-                                                               Me.PreferencesEntity, _
-                                                               CreateTypeDefault, _
-                                                               CounterSelectedItems, _
-                                                               CounterCurrent)
+                                                                   Me.EntityViewMode, _
+                                                                   Me.EntityTabMode, _
+                                                                   CStr(Me.HostTableName), _
+                                                                   String.Empty, _
+                                                                   row.GetRow().DataRow.Row, _
+                                                                   oSubEntityDur, _
+                                                                   Me.EntityManager, _
+                                                                   oParentSubEntityDur, _
+                                                                   oSubEntityManager, _
+                                                                   Me.EntityList, _
+                                                                   Me.EntityManager, _
+                                                                   Nothing, _
+                                                                   Nothing, _
+                                                                   Me.HostApplication.ApplicationState.CurrentContact, _
+                                                                   Me.HostApplication.ApplicationState.CurrentCompany, _
+                                                                   Me.HostApplication.ApplicationState.CurrentGroup, _
+                                                                   Me.Preferences, _
+                                                                   Me.PreferencesEntity, _
+                                                                   CreateTypeDefault, _
+                                                                   CounterSelectedItems, _
+                                                                   CounterCurrent)
 
-                        ' The first selected item decides the flow. Cancel here stops the whole
-                        ' merge, and OK captures whether its settings apply to every remaining
-                        ' row.
-                        If CounterCurrent = 1 Then
-                            If oPrint.ShowDialog = DialogResult.OK Then
-                                AlwaysUseSetting = oPrint.UseSettingForAllRows
-                            Else
-
-                                Exit For
-                            End If
-                        Else
-                            ' Without that choice, each row shows the dialog again, and Cancel on
-                            ' any of them ends the loop.
-                            If AlwaysUseSetting = False Then
-                                '--- Document Merge Window.
+                            ' The first selected item decides the flow. Cancel here stops the whole
+                            ' merge, and OK captures whether its settings apply to every remaining
+                            ' row.
+                            If CounterCurrent = 1 Then
                                 If oPrint.ShowDialog = DialogResult.OK Then
-
+                                    AlwaysUseSetting = oPrint.UseSettingForAllRows
                                 Else
+
                                     Exit For
                                 End If
                             Else
-                                ' With "use for all rows" chosen, later rows print without showing
-                                ' the dialog.
-                                oPrint.PrintDocument()
+                                ' Without that choice, each row shows the dialog again, and Cancel on
+                                ' any of them ends the loop.
+                                If AlwaysUseSetting = False Then
+                                    '--- Document Merge Window.
+                                    If oPrint.ShowDialog = DialogResult.OK Then
+
+                                    Else
+                                        Exit For
+                                    End If
+                                Else
+                                    ' With "use for all rows" chosen, later rows print without showing
+                                    ' the dialog.
+                                    oPrint.PrintDocument()
+                                End If
                             End If
-                        End If
                         End Using
 
 

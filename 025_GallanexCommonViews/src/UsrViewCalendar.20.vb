@@ -255,66 +255,66 @@ Partial Public Class UsrViewCalendar
                 ' Contacts in the picker are sorted by last name and then by first name.
                 Dim sortList As SortCriteria() = New SortCriteria() {New SortCriteria(lastName, ListSortDirection.Ascending), New SortCriteria(firstName, ListSortDirection.Ascending)}
                 Using pickerDialog As ContactPickerDialog = New ContactPickerDialog(CType(HostApplication, ActApplication), HostFramework.Contacts.GetContacts(sortList), selectedContacts)
-                ' The picker is set to require a contact, and the count is still checked again
-                ' after OK.
-                pickerDialog.SelectedContactRequired = True
-                pickerDialog.Text = "Select " & preferencesImpact.GetValue("ACT.Entity.Contact.Text")
+                    ' The picker is set to require a contact, and the count is still checked again
+                    ' after OK.
+                    pickerDialog.SelectedContactRequired = True
+                    pickerDialog.Text = "Select " & preferencesImpact.GetValue("ACT.Entity.Contact.Text")
 
-                ' Index 0 must stay "Replace" and index 1 "Append"; the branch after the dialog
-                ' closes tests SelectedIndex = 0 to mean replace.
-                Dim optionCB As New ComboBox
-                optionCB.DropDownStyle = ComboBoxStyle.DropDownList
-                optionCB.Items.Add("Replace " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
-                optionCB.Items.Add("Append " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
-                pickerDialog.Controls.Add(optionCB)
-                ' The combo box is placed at fixed pixel coordinates on the picker dialog, so
-                ' those coordinates depend on that dialog's own layout.
-                optionCB.Location = New Point(341, 92)
-                optionCB.Size = New Size(271, 21)
-                optionCB.SelectedIndex = 0
+                    ' Index 0 must stay "Replace" and index 1 "Append"; the branch after the dialog
+                    ' closes tests SelectedIndex = 0 to mean replace.
+                    Dim optionCB As New ComboBox
+                    optionCB.DropDownStyle = ComboBoxStyle.DropDownList
+                    optionCB.Items.Add("Replace " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & " in selected rows")
+                    optionCB.Items.Add("Append " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & " to selected rows")
+                    pickerDialog.Controls.Add(optionCB)
+                    ' The combo box is placed at fixed pixel coordinates on the picker dialog, so
+                    ' those coordinates depend on that dialog's own layout.
+                    optionCB.Location = New Point(341, 92)
+                    optionCB.Size = New Size(271, 21)
+                    optionCB.SelectedIndex = 0
 
 
-                If pickerDialog.ShowDialog = DialogResult.OK Then
-                    ' OK can be pressed with nothing chosen. In that case nothing on the activity
-                    ' is changed and the calendar is not refreshed.
-                    If pickerDialog.SelectedContacts.Count = 0 Then
-                        MessageBox.Show("You must select at least one " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Else
-                        Dim oldCursor = System.Windows.Forms.Cursor.Current
-                        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+                    If pickerDialog.ShowDialog = DialogResult.OK Then
+                        ' OK can be pressed with nothing chosen. In that case nothing on the activity
+                        ' is changed and the calendar is not refreshed.
+                        If pickerDialog.SelectedContacts.Count = 0 Then
+                            MessageBox.Show("You must select at least one " & preferencesImpact.GetValue("ACT.Entity.Contact.Text") & ".", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            Dim oldCursor = System.Windows.Forms.Cursor.Current
+                            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                        ' When the tag is not an Activity, nothing is saved, but the cursor is
-                        ' restored and the calendar is still refreshed.
-                        If TypeOf Me.Schedule1.SelectedAppointments(0).Tag Is Activity Then
-                            Dim selectedActivity As Activity = Nothing
-                            selectedActivity = CType(Me.Schedule1.SelectedAppointments(0).Tag, Activity)
-                            If (Not selectedActivity Is Nothing) Then
-                                If optionCB.SelectedIndex = 0 Then
-                                    ' For replace, the list is cleared before adding, so any
-                                    ' contacts not picked are removed from the activity.
-                                    selectedActivity.ActivityContacts.Clear()
-                                    For Each selectedContact As Contact In pickerDialog.SelectedContacts
-                                        selectedActivity.ActivityContacts.Add(selectedContact)
-                                    Next
-                                Else
-                                    ' For append, the existing contacts stay and the picked ones
-                                    ' are added after them.
-                                    For Each selectedContact As Contact In pickerDialog.SelectedContacts
-                                        selectedActivity.ActivityContacts.Add(selectedContact)
-                                    Next
+                            ' When the tag is not an Activity, nothing is saved, but the cursor is
+                            ' restored and the calendar is still refreshed.
+                            If TypeOf Me.Schedule1.SelectedAppointments(0).Tag Is Activity Then
+                                Dim selectedActivity As Activity = Nothing
+                                selectedActivity = CType(Me.Schedule1.SelectedAppointments(0).Tag, Activity)
+                                If (Not selectedActivity Is Nothing) Then
+                                    If optionCB.SelectedIndex = 0 Then
+                                        ' For replace, the list is cleared before adding, so any
+                                        ' contacts not picked are removed from the activity.
+                                        selectedActivity.ActivityContacts.Clear()
+                                        For Each selectedContact As Contact In pickerDialog.SelectedContacts
+                                            selectedActivity.ActivityContacts.Add(selectedContact)
+                                        Next
+                                    Else
+                                        ' For append, the existing contacts stay and the picked ones
+                                        ' are added after them.
+                                        For Each selectedContact As Contact In pickerDialog.SelectedContacts
+                                            selectedActivity.ActivityContacts.Add(selectedContact)
+                                        Next
+                                    End If
+                                    ' The edits made to the activity are written only by this Update
+                                    ' call.
+                                    selectedActivity.Update()
                                 End If
-                                ' The edits made to the activity are written only by this Update
-                                ' call.
-                                selectedActivity.Update()
-                            End If
 
+                            End If
+                            ' The cursor is put back before the refresh, so the wait cursor covers
+                            ' only the save.
+                            System.Windows.Forms.Cursor.Current = oldCursor
+                            RefreshCalendar()
                         End If
-                        ' The cursor is put back before the refresh, so the wait cursor covers
-                        ' only the save.
-                        System.Windows.Forms.Cursor.Current = oldCursor
-                        RefreshCalendar()
                     End If
-                End If
                 End Using
             End If
         Catch ex As Exception
@@ -334,64 +334,64 @@ Partial Public Class UsrViewCalendar
                 ' and no dialog opens.
                 Dim selectedCompanies As CompanyList = CType(Me.Schedule1.SelectedAppointments(0).Tag.GetCompanies, CompanyList)
                 Using frmSelectContactGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, "Companies")
-                frmSelectContactGroupCompany.SelectedCompanies = selectedCompanies
-                frmSelectContactGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                    frmSelectContactGroupCompany.SelectedCompanies = selectedCompanies
+                    frmSelectContactGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
 
-                Dim optionCB As New ComboBox
-                optionCB.DropDownStyle = ComboBoxStyle.DropDownList
-                optionCB.Items.Add("Replace " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & " in selected rows")
-                optionCB.Items.Add("Append " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & " to selected rows")
-                frmSelectContactGroupCompany.Controls.Add(optionCB)
-                ' This position belongs to the group and company selection form, not the contact
-                ' picker, and it is the same in AttachToGroups.
-                optionCB.Location = New Point(95, 2)
-                optionCB.Size = New Size(271, 21)
-                optionCB.SelectedIndex = 0
+                    Dim optionCB As New ComboBox
+                    optionCB.DropDownStyle = ComboBoxStyle.DropDownList
+                    optionCB.Items.Add("Replace " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & " in selected rows")
+                    optionCB.Items.Add("Append " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & " to selected rows")
+                    frmSelectContactGroupCompany.Controls.Add(optionCB)
+                    ' This position belongs to the group and company selection form, not the contact
+                    ' picker, and it is the same in AttachToGroups.
+                    optionCB.Location = New Point(95, 2)
+                    optionCB.Size = New Size(271, 21)
+                    optionCB.SelectedIndex = 0
 
-                If frmSelectContactGroupCompany.ShowDialog = DialogResult.OK Then
-                    If frmSelectContactGroupCompany.SelectedCompanies.Count = 0 Then
-                        MessageBox.Show("You must select at least one " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    Else
-                        Dim oldCursor = System.Windows.Forms.Cursor.Current
-                        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+                    If frmSelectContactGroupCompany.ShowDialog = DialogResult.OK Then
+                        If frmSelectContactGroupCompany.SelectedCompanies.Count = 0 Then
+                            MessageBox.Show("You must select at least one " & preferencesImpact.GetValue("ACT.Entity.Company.Text") & ".", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            Dim oldCursor = System.Windows.Forms.Cursor.Current
+                            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                        If TypeOf Me.Schedule1.SelectedAppointments(0).Tag Is Activity Then
-                            Dim selectedActivity As Activity = Nothing
-                            selectedActivity = CType(Me.Schedule1.SelectedAppointments(0).Tag, Activity)
-                            If (Not selectedActivity Is Nothing) Then
-                                ' For replace, the picked set becomes the whole company list. For
-                                ' append, the old and new company IDs are merged and looked up
-                                ' again.
-                                If optionCB.SelectedIndex = 0 Then
-                                    selectedActivity.SetCompanies(frmSelectContactGroupCompany.SelectedCompanies)
-                                Else
-                                    Dim companiesCount As Integer = 0
-                                    ' The array holds the current companies followed by the picked
-                                    ' ones. For example, 2 attached plus 3 picked gives 5 slots,
-                                    ' indexes 0 to 4. The two loops below must fill it exactly in
-                                    ' that order.
-                                    companiesCount = selectedActivity.GetCompanies.Count + frmSelectContactGroupCompany.SelectedCompanies.Count
-                                    Dim companiesList(companiesCount - 1) As Guid
-                                    Dim index As Integer = 0
-                                    For Each selectedCompany As Company In selectedActivity.GetCompanies
-                                        companiesList(index) = selectedCompany.ID
-                                        index += 1
-                                    Next
-                                    For Each selectedCompany As Company In frmSelectContactGroupCompany.SelectedCompanies
-                                        companiesList(index) = selectedCompany.ID
-                                        index += 1
-                                    Next
+                            If TypeOf Me.Schedule1.SelectedAppointments(0).Tag Is Activity Then
+                                Dim selectedActivity As Activity = Nothing
+                                selectedActivity = CType(Me.Schedule1.SelectedAppointments(0).Tag, Activity)
+                                If (Not selectedActivity Is Nothing) Then
+                                    ' For replace, the picked set becomes the whole company list. For
+                                    ' append, the old and new company IDs are merged and looked up
+                                    ' again.
+                                    If optionCB.SelectedIndex = 0 Then
+                                        selectedActivity.SetCompanies(frmSelectContactGroupCompany.SelectedCompanies)
+                                    Else
+                                        Dim companiesCount As Integer = 0
+                                        ' The array holds the current companies followed by the picked
+                                        ' ones. For example, 2 attached plus 3 picked gives 5 slots,
+                                        ' indexes 0 to 4. The two loops below must fill it exactly in
+                                        ' that order.
+                                        companiesCount = selectedActivity.GetCompanies.Count + frmSelectContactGroupCompany.SelectedCompanies.Count
+                                        Dim companiesList(companiesCount - 1) As Guid
+                                        Dim index As Integer = 0
+                                        For Each selectedCompany As Company In selectedActivity.GetCompanies
+                                            companiesList(index) = selectedCompany.ID
+                                            index += 1
+                                        Next
+                                        For Each selectedCompany As Company In frmSelectContactGroupCompany.SelectedCompanies
+                                            companiesList(index) = selectedCompany.ID
+                                            index += 1
+                                        Next
 
-                                    Dim selectedCompanies1 As CompanyList = HostFramework.Companies.GetCompaniesByID(Nothing, companiesList)
-                                    selectedActivity.SetCompanies(selectedCompanies1)
+                                        Dim selectedCompanies1 As CompanyList = HostFramework.Companies.GetCompaniesByID(Nothing, companiesList)
+                                        selectedActivity.SetCompanies(selectedCompanies1)
+                                    End If
+                                    selectedActivity.Update()
                                 End If
-                                selectedActivity.Update()
                             End If
+                            System.Windows.Forms.Cursor.Current = oldCursor
+                            RefreshCalendar()
                         End If
-                        System.Windows.Forms.Cursor.Current = oldCursor
-                        RefreshCalendar()
                     End If
-                End If
                 End Using
             End If
         Catch ex As Exception

@@ -55,13 +55,13 @@ Partial Public Class UsrViewTaskList
                 ' The dialog opens on the stored start and end. If either stored value is empty or
                 ' not a date, Date.Parse throws and no dialog is shown.
                 Using frmDte As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
-                If frmDte.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' The dates are stored as short date strings and read back with Date.Parse, so
-                    ' both depend on the same culture settings.
-                    PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
-                    PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
-                    RefreshTaskListPlus()
-                End If
+                    If frmDte.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' The dates are stored as short date strings and read back with Date.Parse, so
+                        ' both depend on the same culture settings.
+                        PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
+                        PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
+                        RefreshTaskListPlus()
+                    End If
                 End Using
             End If
         Catch ex As Exception

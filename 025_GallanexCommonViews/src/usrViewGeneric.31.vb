@@ -170,29 +170,29 @@ Partial Public Class usrViewGeneric
             End Select
 
             Using oForm As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(HostApplication, HostFramework, _
-                                                                            EntityViewMode, _
-                                                                                  EntityTabMode, HostTableName, String.Empty, Nothing, _
-                                                                                  oSelectedSubEntity, EntityManager, _
-                                                                                  oSelectedEntityItem, oSelectedEntityManager, EntityList, EntityManager, _
-                                                                                 oActivity, oOpportunity, oContact, oCompany, oGroup, Preferences, PreferencesEntity, CreateTypeDefault, intSelectedCount, intRowCount)
+                                                                                EntityViewMode, _
+                                                                                      EntityTabMode, HostTableName, String.Empty, Nothing, _
+                                                                                      oSelectedSubEntity, EntityManager, _
+                                                                                      oSelectedEntityItem, oSelectedEntityManager, EntityList, EntityManager, _
+                                                                                     oActivity, oOpportunity, oContact, oCompany, oGroup, Preferences, PreferencesEntity, CreateTypeDefault, intSelectedCount, intRowCount)
 
-            ' The first selected item always shows the dialog. OK with "use setting for all rows"
-            ' makes every later record print directly with no dialog, and Cancel on any dialog
-            ' stops the whole merge for the remaining rows.
-            If intRowCount = 1 Then 'if single record show form
-              If oForm.ShowDialog() = DialogResult.OK Then
-                bMultiRow = oForm.UseSettingForAllRows
-              Else
-                Exit For
-              End If
-            ElseIf bMultiRow = False Then 'if multi record and flag not set ask each time
-              If oForm.ShowDialog() = DialogResult.OK Then
-              Else
-                Exit For
-              End If
-            Else
-              oForm.PrintDocument()
-            End If
+                ' The first selected item always shows the dialog. OK with "use setting for all rows"
+                ' makes every later record print directly with no dialog, and Cancel on any dialog
+                ' stops the whole merge for the remaining rows.
+                If intRowCount = 1 Then 'if single record show form
+                  If oForm.ShowDialog() = DialogResult.OK Then
+                    bMultiRow = oForm.UseSettingForAllRows
+                  Else
+                    Exit For
+                  End If
+                ElseIf bMultiRow = False Then 'if multi record and flag not set ask each time
+                  If oForm.ShowDialog() = DialogResult.OK Then
+                  Else
+                    Exit For
+                  End If
+                Else
+                  oForm.PrintDocument()
+                End If
             End Using
           ElseIf usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
             Windows.Forms.MessageBox.Show("Please select a row from the list to merge into the template.", _
