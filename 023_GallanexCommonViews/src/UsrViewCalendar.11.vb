@@ -128,7 +128,7 @@ Partial Public Class UsrViewCalendar
 
     ''' <summary>
     ''' Column setup runs first and its failure is logged but does not stop the rules from loading.
-    ''' Any failure from the load onward skips the remaining bindings without logging.
+    ''' Any failure from the load onward skips the remaining bindings and is logged.
     ''' </summary>
     Public Sub BindColors(ByVal ColorFilename As String)
 

@@ -210,8 +210,6 @@ Partial Public Class UsrViewCalendar
 
                         Dim ActivityType As Act.Framework.Activities.ActivityType
                         Dim DoubleClickDialog As Boolean = False
-                        ' The preferred type can be replaced below by the owner row's text when
-                        ' rows are grouped by type.
                         ActivityType = HostFramework.Activities.GetActivityType(PreferencesCVP.GetValue("Schedule.MouseDoubleClickActivityType"))
 
                         Dim DefaultActivityType As Boolean = True

@@ -246,8 +246,8 @@ Partial Public Class UsrViewTaskList
     End Sub
 
     ''' <summary>
-    ''' If the factory file is missing, only that file is written. If it exists, it is overwritten
-    ''' from the current grid and the base layout is written as well.
+    ''' If the factory file is missing, only that file is written. If it exists, only the base
+    ''' layout is written from the current grid.
     ''' </summary>
     Friend Sub CreateBaseLayout(ByVal mGrid As Janus.Windows.GridEX.GridEX)
         'add facory setting 1x

@@ -93,7 +93,7 @@ namespace Janus.Windows.GridEX
         /// <summary>Sizes the column to its contents.</summary>
         public void AutoSize()
         {
-            if (Table != null && Table.GridEX != null) Table.GridEX.AutoSizeColumn(this);
+            if (GridEX != null) GridEX.AutoSizeColumn(this);
         }
 
         public string HeaderToolTip { get; set; }
