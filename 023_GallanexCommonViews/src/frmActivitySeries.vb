@@ -202,15 +202,14 @@ Public Class frmActivitySeries
             Try
                 Dim MouseDoubleClick As Boolean = False
 
-                ' The preference values are compared to the exact string "TRUE". A new activity is
-                ' created only when both the double-click and the drag preferences match.
+                ' The preference value is compared to the exact string "TRUE".
                 If Preferences.GetValue("Schedule.MouseDoubleClick") = "TRUE" Then
                     ' By default the calendar owner is the current user's own contact record.
                     Dim CalendarDelegateGrantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(HostFramework.Contacts.GetMyRecord.ID)
                     Dim ActivityType As Act.Framework.Activities.ActivityType = HostFramework.Activities.GetActivityType(Preferences.GetValue("Schedule.MouseDoubleClickActivityType"))
                     Dim MouseDoubleClickCreateActivity As Boolean = True
 
-                    If MouseDoubleClickCreateActivity = True And Preferences.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                    If MouseDoubleClickCreateActivity = True Then
 
                         Dim strDisplayColumns As String = Preferences.GetValue("Calendar.MultipleColumns")
                         Select Case strDisplayColumns

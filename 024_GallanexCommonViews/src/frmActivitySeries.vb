@@ -280,7 +280,7 @@ Public Class frmActivitySeries
                     End If
 
 
-                    If ((SameDay = True) And (Preferences.GetValue("Schedule.MouseDrag") = "TRUE")) Then
+                    If SameDay = True Then
 
                         Dim ddd As String = Preferences.GetValue("Calendar.MultipleColumns")
 

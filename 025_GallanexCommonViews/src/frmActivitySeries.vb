@@ -202,7 +202,7 @@ Public Class frmActivitySeries
                 Dim clickedOnItem As Boolean = False
 
 
-                ' Creation needs both preferences to equal "TRUE" exactly; the comparison is
+                ' Creation needs the preference to equal "TRUE" exactly; the comparison is
                 ' case-sensitive.
                 If Preferences.GetValue("Schedule.MouseDoubleClick") = "TRUE" Then
                     Dim atm As Act.Framework.Activities.ActivityType
@@ -215,7 +215,7 @@ Public Class frmActivitySeries
                     End If
 
 
-                    If inView And Preferences.GetValue("Schedule.MouseDrag") = "TRUE" Then
+                    If inView Then
                         'enable drag and drop creation now....
 
                         Select Case Preferences.GetValue("Calendar.MultipleColumns")
