@@ -8,6 +8,7 @@ Public Class frmAboutImpactAdminModule
     Private HostFramework As Act.Framework.ActFramework
     Private PluginMode As Gallanex.Common.Utilities.GallanexEnumorators.PluginMode
     Private odsAvailUsers As New DataTable("AvailUsers")
+    Private UsersLoaded As Boolean = False
 #Region "Properties"
     Private ReadOnly Property UserDirectory() As String
         Get
@@ -52,7 +53,7 @@ Public Class frmAboutImpactAdminModule
         Try
             ' WriteSchema stores the column types with the data, so a later ReadXml brings AppMode
             ' back as an integer rather than text.
-            odsAvailUsers.WriteXml(Me.UsersAdminFile, XmlWriteMode.WriteSchema)
+            If UsersLoaded Then odsAvailUsers.WriteXml(Me.UsersAdminFile, XmlWriteMode.WriteSchema)
         Catch ex As exception
             LogError.Write(ex, "SavePreferences")
             MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -193,6 +194,7 @@ Public Class frmAboutImpactAdminModule
             gridEXValueListItemCollection1.Add(New Janus.Windows.GridEX.GridEXValueListItem(1, "Runtime"))
             gridEXValueListItemCollection1.Add(New Janus.Windows.GridEX.GridEXValueListItem(2, "Designer"))
             Me.GridEXUsers.SetDataBinding(Me.odsAvailUsers, "")
+            UsersLoaded = True
         Catch ex As exception
             LogError.Write(ex, "LoadAvailUsers")
         End Try

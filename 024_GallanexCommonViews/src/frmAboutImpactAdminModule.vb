@@ -17,6 +17,7 @@ Public Class frmAboutImpactAdminModule
   Dim PluginMode As GallanexEnumorators.PluginMode
 
   Private odsAvailUsers As New DataTable("AvailUsers")
+  Private UsersLoaded As Boolean = False
 
 #End Region
 
@@ -76,7 +77,7 @@ Public Class frmAboutImpactAdminModule
   Private Sub SavePreferences()
     Try
       ' The schema is written so that AppMode is read back as an Integer.
-      odsAvailUsers.WriteXml(Me.UsersAdminFile, XmlWriteMode.WriteSchema)
+      If UsersLoaded Then odsAvailUsers.WriteXml(Me.UsersAdminFile, XmlWriteMode.WriteSchema)
     Catch ex As Exception
       LogError.Write(ex, "SavePreferences")
       MessageBox.Show("The settings could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -219,6 +220,7 @@ Public Class frmAboutImpactAdminModule
         .Add(New Janus.Windows.GridEX.GridEXValueListItem(2, "Designer"))
       End With
       Me.GridEXUsers.SetDataBinding(odsAvailUsers, "")
+      UsersLoaded = True
 
     Catch ex As Exception
       LogError.Write(ex, "LoadAvailUsers")
