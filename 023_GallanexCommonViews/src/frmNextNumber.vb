@@ -272,91 +272,93 @@ Public Class frmNextNumber
     End Sub
     'edit buttons
     Private Sub UiBtnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnNew.Click
-        Dim frmNew As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
-        frmNew.txtDescription.Text = "Enter description"
-        frmNew.txtNumber.Text = "Enter last number used"
-        frmNew.radRandom.Checked = False
-        frmNew.numRandom.Value = 0
-        frmNew.PopulateActFields()
-        If frmNew.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim mRow1 As System.Data.DataRow
-            mRow1 = DataSet1.Tables("NextNumber").NewRow
-            mRow1.Item("Description") = frmNew.txtDescription.Text
-            mRow1.Item("LastNumber") = frmNew.txtNumber.Text
-            mRow1.Item("NextNumber") = ""
-            mRow1.Item("IsRandom") = frmNew.radRandom.Checked
-            mRow1.Item("RandomLength") = frmNew.numRandom.Value
-            mRow1.Item("IsStatic") = frmNew.RadStatic.Checked
-            ' Static series store the text from the static box instead of the number box.
-            If frmNew.RadStatic.Checked Then
-                mRow1.Item("LastNumber") = frmNew.txtNumberStatic.Text
+        Using frmNew As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
+            frmNew.txtDescription.Text = "Enter description"
+            frmNew.txtNumber.Text = "Enter last number used"
+            frmNew.radRandom.Checked = False
+            frmNew.numRandom.Value = 0
+            frmNew.PopulateActFields()
+            If frmNew.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim mRow1 As System.Data.DataRow
+                mRow1 = DataSet1.Tables("NextNumber").NewRow
+                mRow1.Item("Description") = frmNew.txtDescription.Text
+                mRow1.Item("LastNumber") = frmNew.txtNumber.Text
+                mRow1.Item("NextNumber") = ""
+                mRow1.Item("IsRandom") = frmNew.radRandom.Checked
+                mRow1.Item("RandomLength") = frmNew.numRandom.Value
+                mRow1.Item("IsStatic") = frmNew.RadStatic.Checked
+                ' Static series store the text from the static box instead of the number box.
+                If frmNew.RadStatic.Checked Then
+                    mRow1.Item("LastNumber") = frmNew.txtNumberStatic.Text
+                End If
+                DataSet1.Tables("NextNumber").Rows.Add(mRow1)
+                DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+                ' The new row gets its NextNumber only from this refresh.
+                RefreshNextNumberList()
             End If
-            DataSet1.Tables("NextNumber").Rows.Add(mRow1)
-            DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
-            ' The new row gets its NextNumber only from this refresh.
-            RefreshNextNumberList()
-        End If
+        End Using
     End Sub
 
     Private Sub UiBtnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnEdit.Click
         Try
             If Not GridEX1.GetRow Is Nothing Then
-                Dim frmReg As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
-                frmReg.txtDescription.Text = GridEX1.GetRow.DataRow.item("Description")
-                frmReg.txtNumber.Text = GridEX1.GetRow.DataRow.item("LastNumber")
-                frmReg.radRandom.Checked = GridEX1.GetRow.DataRow.item("IsRandom")
-                frmReg.numRandom.Value = GridEX1.GetRow.DataRow.item("RandomLength")
-                'static
-                frmReg.RadStatic.Checked = GridEX1.GetRow.DataRow.item("IsStatic")
-                frmReg.txtNumberStatic.Text = GridEX1.GetRow.DataRow.item("LastNumber")
-                frmReg.PopulateActFields()
-                If (GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") <> -1) And (GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") <> -1) Then
+                Using frmReg As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
+                    frmReg.txtDescription.Text = GridEX1.GetRow.DataRow.item("Description")
+                    frmReg.txtNumber.Text = GridEX1.GetRow.DataRow.item("LastNumber")
+                    frmReg.radRandom.Checked = GridEX1.GetRow.DataRow.item("IsRandom")
+                    frmReg.numRandom.Value = GridEX1.GetRow.DataRow.item("RandomLength")
+                    'static
+                    frmReg.RadStatic.Checked = GridEX1.GetRow.DataRow.item("IsStatic")
+                    frmReg.txtNumberStatic.Text = GridEX1.GetRow.DataRow.item("LastNumber")
+                    frmReg.PopulateActFields()
+                    If (GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") <> -1) And (GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") <> -1) Then
 
 
-                    If GridEX1.GetRow.DataRow.item("LastNumber").ToString.EndsWith(">>") Then
-                        'set it up
-                        Dim Field As String
-                        Try
-                            frmReg.radACTField.Checked = True
-                            ' The field name lies between the first "<<" and the first ">>"; for
-                            ' "<<Company>>" that is start 2, length 9 - 0 - 2 = 7, giving
-                            ' "Company".
-                            Field = GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") + 2, GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") - GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") - 2)
-                            frmReg.cboACTfields.SelectedText = Field
-                            frmReg.cboACTfields.Text = Field
-                        Catch ex As Exception
-                        End Try
+                        If GridEX1.GetRow.DataRow.item("LastNumber").ToString.EndsWith(">>") Then
+                            'set it up
+                            Dim Field As String
+                            Try
+                                frmReg.radACTField.Checked = True
+                                ' The field name lies between the first "<<" and the first ">>"; for
+                                ' "<<Company>>" that is start 2, length 9 - 0 - 2 = 7, giving
+                                ' "Company".
+                                Field = GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") + 2, GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") - GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") - 2)
+                                frmReg.cboACTfields.SelectedText = Field
+                                frmReg.cboACTfields.Text = Field
+                            Catch ex As Exception
+                            End Try
 
+                        End If
                     End If
-                End If
-                If frmReg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If frmReg.ShowDialog = Windows.Forms.DialogResult.OK Then
 
-                    GridEX1.GetRow.DataRow.item("Description") = frmReg.txtDescription.Text
-                    If frmReg.radACTField.Checked Then
-                        ' Saving a field keeps only "<<name>>", so any prefix before the token is
-                        ' dropped.
-                        Dim FieldToSave As String = "<<" + frmReg.cboACTfields.Text + ">>"
-                        GridEX1.GetRow.DataRow.item("LastNumber") = FieldToSave
-                    Else
-                        GridEX1.GetRow.DataRow.item("LastNumber") = frmReg.txtNumber.Text
-                    End If
-                    ' Order matters: a random choice clears LastNumber, and a static choice then
-                    ' overrides LastNumber and zeroes RandomLength.
-                    GridEX1.GetRow.DataRow.item("IsRandom") = frmReg.radRandom.Checked
-                    If frmReg.radRandom.Checked Then
-                        GridEX1.GetRow.DataRow.item("LastNumber") = String.Empty
-                    End If
-                    GridEX1.GetRow.DataRow.item("RandomLength") = frmReg.numRandom.Value
-                    GridEX1.GetRow.DataRow.item("IsStatic") = frmReg.RadStatic.Checked
-                    If frmReg.RadStatic.Checked Then
-                        GridEX1.GetRow.DataRow.item("LastNumber") = frmReg.txtNumberStatic.Text
-                        GridEX1.GetRow.DataRow.item("RandomLength") = 0
+                        GridEX1.GetRow.DataRow.item("Description") = frmReg.txtDescription.Text
+                        If frmReg.radACTField.Checked Then
+                            ' Saving a field keeps the prefix before the token, as in "QU-0041<<name>>".
+                            Dim FieldToSave As String = "<<" + frmReg.cboACTfields.Text + ">>"
+                            If GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") > 0 And GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") <> -1 Then FieldToSave = GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<")) + FieldToSave
+                            GridEX1.GetRow.DataRow.item("LastNumber") = FieldToSave
+                        Else
+                            GridEX1.GetRow.DataRow.item("LastNumber") = frmReg.txtNumber.Text
+                        End If
+                        ' Order matters: a random choice clears LastNumber, and a static choice then
+                        ' overrides LastNumber and zeroes RandomLength.
+                        GridEX1.GetRow.DataRow.item("IsRandom") = frmReg.radRandom.Checked
+                        If frmReg.radRandom.Checked Then
+                            GridEX1.GetRow.DataRow.item("LastNumber") = String.Empty
+                        End If
+                        GridEX1.GetRow.DataRow.item("RandomLength") = frmReg.numRandom.Value
+                        GridEX1.GetRow.DataRow.item("IsStatic") = frmReg.RadStatic.Checked
+                        If frmReg.RadStatic.Checked Then
+                            GridEX1.GetRow.DataRow.item("LastNumber") = frmReg.txtNumberStatic.Text
+                            GridEX1.GetRow.DataRow.item("RandomLength") = 0
 
-                    End If
-                    DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+                        End If
+                        DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
 
-                    RefreshNextNumberList()
-                End If
+                        RefreshNextNumberList()
+                    End If
+                End Using
 
             End If
         Catch ex As Exception

@@ -232,7 +232,7 @@ Public Class frmNextNumber
             ' with "<<" stay as they are.
             If GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf("<<") <> -1 And GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf(">>") <> -1 Then
                 If Not GridEX1.GetRow.DataRow("LastNumber").ToString.StartsWith("<<") Then
-                    GridEX1.GetRow.DataRow("LastNumber") = Numbers.GetNextNumber(GridEX1.GetRow.DataRow("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow("LastNumber").IndexOf("<<"))) & " - " & GridEX1.GetRow.DataRow("LastNumber").substring(GridEX1.GetRow.DataRow("LastNumber").indexof("<<"))
+                    GridEX1.GetRow.DataRow("LastNumber") = Numbers.GetNextNumber(GridEX1.GetRow.DataRow("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow("LastNumber").IndexOf("<<"))) & GridEX1.GetRow.DataRow("LastNumber").substring(GridEX1.GetRow.DataRow("LastNumber").indexof("<<"))
                 Else
                     ' do nothing
                 End If
@@ -248,104 +248,109 @@ Public Class frmNextNumber
     End Sub
 
     Private Sub uiBtnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdd.Click
-        Dim frmNextNumberEditInstance As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesOLP)
-        ' Put here defaults
-        frmNextNumberEditInstance.txtDescription.Text = "Enter description"
-        frmNextNumberEditInstance.txtNumber.Text = "Enter last number used"
-        frmNextNumberEditInstance.radRandom.Checked = False
-        frmNextNumberEditInstance.numRandom.Value = 0
+        Using frmNextNumberEditInstance As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesOLP)
+            ' Put here defaults
+            frmNextNumberEditInstance.txtDescription.Text = "Enter description"
+            frmNextNumberEditInstance.txtNumber.Text = "Enter last number used"
+            frmNextNumberEditInstance.radRandom.Checked = False
+            frmNextNumberEditInstance.numRandom.Value = 0
 
-        ' Add ACT Fields Dropdown 
-        frmNextNumberEditInstance.PopulateActFields()
-        ' Show the dialog
-        If frmNextNumberEditInstance.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim row As DataRow
-            row = DataSet1.Tables("NextNumber").NewRow()
-            row("Description") = frmNextNumberEditInstance.txtDescription.Text
-            row("LastNumber") = frmNextNumberEditInstance.txtNumber.Text
-            row("NextNumber") = ""
-            row("IsRandom") = frmNextNumberEditInstance.radRandom.Checked
-            ' The Decimal from the numeric box is stored in the Integer column.
-            row("RandomLength") = frmNextNumberEditInstance.numRandom.Value
-            row("IsStatic") = frmNextNumberEditInstance.RadStatic.Checked
-            If frmNextNumberEditInstance.RadStatic.Checked Then
-                ' Static series keep their fixed text in LastNumber, taken from the static box
-                ' instead of the number box.
-                row("LastNumber") = frmNextNumberEditInstance.txtNumberStatic.Text
+            ' Add ACT Fields Dropdown 
+            frmNextNumberEditInstance.PopulateActFields()
+            ' Show the dialog
+            If frmNextNumberEditInstance.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim row As DataRow
+                row = DataSet1.Tables("NextNumber").NewRow()
+                row("Description") = frmNextNumberEditInstance.txtDescription.Text
+                row("LastNumber") = frmNextNumberEditInstance.txtNumber.Text
+                row("NextNumber") = ""
+                row("IsRandom") = frmNextNumberEditInstance.radRandom.Checked
+                ' The Decimal from the numeric box is stored in the Integer column.
+                row("RandomLength") = frmNextNumberEditInstance.numRandom.Value
+                row("IsStatic") = frmNextNumberEditInstance.RadStatic.Checked
+                If frmNextNumberEditInstance.RadStatic.Checked Then
+                    ' Static series keep their fixed text in LastNumber, taken from the static box
+                    ' instead of the number box.
+                    row("LastNumber") = frmNextNumberEditInstance.txtNumberStatic.Text
+                End If
+                DataSet1.Tables("NextNumber").Rows.Add(row)
+                ' Write Schema
+                DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+                RefreshNextNumberList()
             End If
-            DataSet1.Tables("NextNumber").Rows.Add(row)
-            ' Write Schema
-            DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
-            RefreshNextNumberList()
-        End If
+        End Using
     End Sub
 
     Private Sub uiBtnChange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnChange.Click
         Try
             If GridEX1.GetRow IsNot Nothing Then
-                Dim frmNextNumberEditInstance As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesOLP)
-                frmNextNumberEditInstance.txtDescription.Text = GridEX1.GetRow.DataRow("Description")
-                frmNextNumberEditInstance.txtNumber.Text = GridEX1.GetRow.DataRow("LastNumber")
-                frmNextNumberEditInstance.radRandom.Checked = GridEX1.GetRow.DataRow("IsRandom")
-                frmNextNumberEditInstance.numRandom.Value = GridEX1.GetRow.DataRow("RandomLength")
-                frmNextNumberEditInstance.RadStatic.Checked = GridEX1.GetRow.DataRow("IsStatic")
-                frmNextNumberEditInstance.txtNumberStatic.Text = GridEX1.GetRow.DataRow("LastNumber")
-                ' Add ACT Fields Dropdown 
-                frmNextNumberEditInstance.PopulateActFields()
+                Using frmNextNumberEditInstance As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesOLP)
+                    frmNextNumberEditInstance.txtDescription.Text = GridEX1.GetRow.DataRow("Description")
+                    frmNextNumberEditInstance.txtNumber.Text = GridEX1.GetRow.DataRow("LastNumber")
+                    frmNextNumberEditInstance.radRandom.Checked = GridEX1.GetRow.DataRow("IsRandom")
+                    frmNextNumberEditInstance.numRandom.Value = GridEX1.GetRow.DataRow("RandomLength")
+                    frmNextNumberEditInstance.RadStatic.Checked = GridEX1.GetRow.DataRow("IsStatic")
+                    frmNextNumberEditInstance.txtNumberStatic.Text = GridEX1.GetRow.DataRow("LastNumber")
+                    ' Add ACT Fields Dropdown 
+                    frmNextNumberEditInstance.PopulateActFields()
 
 
-                If GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf("<<") <> -1 And GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf(">>") <> -1 Then
-                    If GridEX1.GetRow.DataRow("LastNumber").ToString.EndsWith(">>") Then
+                    If GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf("<<") <> -1 And GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf(">>") <> -1 Then
+                        If GridEX1.GetRow.DataRow("LastNumber").ToString.EndsWith(">>") Then
 
-                        ' Preselecting the bracketed field name is best effort. On failure, the
-                        ' field list stays as populated.
-                        Try
-                            frmNextNumberEditInstance.radACTField.Checked = True
-                            Dim tmpString = GridEX1.GetRow.DataRow("LastNumber").ToString
-                            Dim startpos = GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf("<<") + 2
-                            Dim endpos = GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf(">>") - 2
+                            ' Preselecting the bracketed field name is best effort. On failure, the
+                            ' field list stays as populated.
+                            Try
+                                frmNextNumberEditInstance.radACTField.Checked = True
+                                Dim tmpString = GridEX1.GetRow.DataRow("LastNumber").ToString
+                                Dim startpos = GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf("<<") + 2
+                                Dim endpos = GridEX1.GetRow.DataRow("LastNumber").ToString.IndexOf(">>")
 
-                            Dim tmpString2 As String = tmpString.Substring(startpos, endpos)
+                                Dim tmpString2 As String = tmpString.Substring(startpos, endpos - startpos)
 
 
-                            frmNextNumberEditInstance.cboACTfields.SelectedText = tmpString2
-                            frmNextNumberEditInstance.cboACTfields.Text = tmpString2
-                        Catch
-                        End Try
+                                frmNextNumberEditInstance.cboACTfields.SelectedText = tmpString2
+                                frmNextNumberEditInstance.cboACTfields.Text = tmpString2
+                            Catch
+                            End Try
+                        End If
+
                     End If
 
-                End If
-
-                ' Show the dialog
-                If frmNextNumberEditInstance.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    ' Show the dialog
+                    If frmNextNumberEditInstance.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
 
-                    GridEX1.GetRow.DataRow("Description") = frmNextNumberEditInstance.txtDescription.Text
-                    If frmNextNumberEditInstance.radACTField.Checked Then
-                        ' An Act field choice is stored wrapped in brackets so the refresh treats
-                        ' it as a merge template.
-                        GridEX1.GetRow.DataRow("LastNumber") = "<<" & frmNextNumberEditInstance.cboACTfields.Text & ">>"
-                    Else
-                        GridEX1.GetRow.DataRow("LastNumber") = frmNextNumberEditInstance.txtNumber.Text
+                        GridEX1.GetRow.DataRow("Description") = frmNextNumberEditInstance.txtDescription.Text
+                        If frmNextNumberEditInstance.radACTField.Checked Then
+                            ' An Act field choice is stored wrapped in brackets so the refresh treats
+                            ' it as a merge template.
+                            Dim tmpLast As String = GridEX1.GetRow.DataRow("LastNumber").ToString
+                            Dim tmpPrefix As String = ""
+                            If tmpLast.IndexOf("<<") > 0 And tmpLast.IndexOf(">>") <> -1 Then tmpPrefix = tmpLast.Substring(0, tmpLast.IndexOf("<<"))
+                            GridEX1.GetRow.DataRow("LastNumber") = tmpPrefix & "<<" & frmNextNumberEditInstance.cboACTfields.Text & ">>"
+                        Else
+                            GridEX1.GetRow.DataRow("LastNumber") = frmNextNumberEditInstance.txtNumber.Text
+                        End If
+                        GridEX1.GetRow.DataRow("IsRandom") = frmNextNumberEditInstance.radRandom.Checked
+                        If frmNextNumberEditInstance.radRandom.Checked Then
+                            ' Random series ignore LastNumber, so it is cleared.
+                            GridEX1.GetRow.DataRow("LastNumber") = String.Empty
+                        End If
+                        GridEX1.GetRow.DataRow("RandomLength") = frmNextNumberEditInstance.numRandom.Value
+                        GridEX1.GetRow.DataRow("IsStatic") = frmNextNumberEditInstance.RadStatic.Checked
+                        ' The static case is applied last, so its text wins over any number or field
+                        ' set above, and its random length is cleared.
+                        If frmNextNumberEditInstance.RadStatic.Checked Then
+                            GridEX1.GetRow.DataRow("LastNumber") = frmNextNumberEditInstance.txtNumberStatic.Text
+                            GridEX1.GetRow.DataRow("RandomLength") = 0
+                        End If
+                        ' Write Schema
+                        DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+                        RefreshNextNumberList()
+
                     End If
-                    GridEX1.GetRow.DataRow("IsRandom") = frmNextNumberEditInstance.radRandom.Checked
-                    If frmNextNumberEditInstance.radRandom.Checked Then
-                        ' Random series ignore LastNumber, so it is cleared.
-                        GridEX1.GetRow.DataRow("LastNumber") = String.Empty
-                    End If
-                    GridEX1.GetRow.DataRow("RandomLength") = frmNextNumberEditInstance.numRandom.Value
-                    GridEX1.GetRow.DataRow("IsStatic") = frmNextNumberEditInstance.RadStatic.Checked
-                    ' The static case is applied last, so its text wins over any number or field
-                    ' set above, and its random length is cleared.
-                    If frmNextNumberEditInstance.RadStatic.Checked Then
-                        GridEX1.GetRow.DataRow("LastNumber") = frmNextNumberEditInstance.txtNumberStatic.Text
-                        GridEX1.GetRow.DataRow("RandomLength") = 0
-                    End If
-                    ' Write Schema
-                    DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
-                    RefreshNextNumberList()
-
-                End If
+                End Using
 
             End If
         Catch ex As Exception

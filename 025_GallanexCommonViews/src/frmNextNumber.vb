@@ -312,111 +312,115 @@ Partial Public Class frmNextNumber
 
     Private Sub UiBtnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnNew.Click
         Dim NewNumberRow As DataRow
-        Dim frmNextEdit As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
+        Using frmNextEdit As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
 
-        '*** Show form ***
-        frmNextEdit.txtDescription.Text = "Enter description"
-        ' These placeholders are real text. If the user leaves them unchanged, they are saved as
-        ' the series.
-        frmNextEdit.txtNumber.Text = "Enter last number used"
-        frmNextEdit.radRandom.Checked = False
-        frmNextEdit.numRandom.Value = 0
-        frmNextEdit.PopulateActFields()
+            '*** Show form ***
+            frmNextEdit.txtDescription.Text = "Enter description"
+            ' These placeholders are real text. If the user leaves them unchanged, they are saved as
+            ' the series.
+            frmNextEdit.txtNumber.Text = "Enter last number used"
+            frmNextEdit.radRandom.Checked = False
+            frmNextEdit.numRandom.Value = 0
+            frmNextEdit.PopulateActFields()
 
-        '*** Create a new template ***
-        If frmNextEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
-            NewNumberRow = DataSet1.Tables("NextNumber").NewRow()
-            NewNumberRow("Description") = frmNextEdit.txtDescription.Text
-            NewNumberRow("LastNumber") = frmNextEdit.txtNumber.Text
-            NewNumberRow("NextNumber") = ""
-            NewNumberRow("IsRandom") = frmNextEdit.radRandom.Checked
-            NewNumberRow("RandomLength") = frmNextEdit.numRandom.Value
-            NewNumberRow("IsStatic") = frmNextEdit.RadStatic.Checked
-            If frmNextEdit.RadStatic.Checked Then
-                ' A static series stores its fixed text in LastNumber, replacing the number field.
-                NewNumberRow("LastNumber") = frmNextEdit.txtNumberStatic.Text
+            '*** Create a new template ***
+            If frmNextEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
+                NewNumberRow = DataSet1.Tables("NextNumber").NewRow()
+                NewNumberRow("Description") = frmNextEdit.txtDescription.Text
+                NewNumberRow("LastNumber") = frmNextEdit.txtNumber.Text
+                NewNumberRow("NextNumber") = ""
+                NewNumberRow("IsRandom") = frmNextEdit.radRandom.Checked
+                NewNumberRow("RandomLength") = frmNextEdit.numRandom.Value
+                NewNumberRow("IsStatic") = frmNextEdit.RadStatic.Checked
+                If frmNextEdit.RadStatic.Checked Then
+                    ' A static series stores its fixed text in LastNumber, replacing the number field.
+                    NewNumberRow("LastNumber") = frmNextEdit.txtNumberStatic.Text
+                End If
+
+                '*** Add the template to the table. ***
+                DataSet1.Tables("NextNumber").Rows.Add(NewNumberRow)
+
+                '*** Save the new file ***
+                DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+
+                '*** Reload templates and show them in the temlates gridex ***
+                RefreshNextNumberList()
             End If
-
-            '*** Add the template to the table. ***
-            DataSet1.Tables("NextNumber").Rows.Add(NewNumberRow)
-
-            '*** Save the new file ***
-            DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
-
-            '*** Reload templates and show them in the temlates gridex ***
-            RefreshNextNumberList()
-        End If
+        End Using
     End Sub
 
     Private Sub UiBtnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnEdit.Click
         Try
             If Not GridEX1.GetRow Is Nothing Then
-                Dim frmNextEdit As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
-                frmNextEdit.txtDescription.Text = GridEX1.GetRow.DataRow.Item("Description")
-                frmNextEdit.txtNumber.Text = GridEX1.GetRow.DataRow.Item("LastNumber")
-                ' The refresh has already replaced null flags with False, so these assignments
-                ' receive Booleans.
-                frmNextEdit.radRandom.Checked = GridEX1.GetRow.DataRow.Item("IsRandom")
-                frmNextEdit.numRandom.Value = GridEX1.GetRow.DataRow.Item("RandomLength")
-                frmNextEdit.RadStatic.Checked = GridEX1.GetRow.DataRow.Item("IsStatic")
-                frmNextEdit.txtNumberStatic.Text = GridEX1.GetRow.DataRow.Item("LastNumber")
-                frmNextEdit.PopulateActFields()
+                Using frmNextEdit As New frmNextNumberEdit(HostApplication, HostFramework, PreferencesEntity)
+                    frmNextEdit.txtDescription.Text = GridEX1.GetRow.DataRow.Item("Description")
+                    frmNextEdit.txtNumber.Text = GridEX1.GetRow.DataRow.Item("LastNumber")
+                    ' The refresh has already replaced null flags with False, so these assignments
+                    ' receive Booleans.
+                    frmNextEdit.radRandom.Checked = GridEX1.GetRow.DataRow.Item("IsRandom")
+                    frmNextEdit.numRandom.Value = GridEX1.GetRow.DataRow.Item("RandomLength")
+                    frmNextEdit.RadStatic.Checked = GridEX1.GetRow.DataRow.Item("IsStatic")
+                    frmNextEdit.txtNumberStatic.Text = GridEX1.GetRow.DataRow.Item("LastNumber")
+                    frmNextEdit.PopulateActFields()
 
-                If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") <> -1 And GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") <> -1 Then
-                    '*** If starts with << then a field is coming. ***
-                    If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.EndsWith(">>") Then
-                        Dim SelectedValue As String
+                    If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") <> -1 And GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") <> -1 Then
+                        '*** If starts with << then a field is coming. ***
+                        If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.EndsWith(">>") Then
+                            Dim SelectedValue As String
 
-                        Try
-                            frmNextEdit.radACTField.Checked = True
-                            Dim str As String = GridEX1.GetRow.DataRow.Item("LastNumber").ToString
-                            ' For "<<Company>>": pos2 = 0 + 2 = 2 and pos3 = 9 - 2 = 7, so
-                            ' Substring(2, 7) gives "Company".
-                            Dim pos2 As Integer = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") + 2
-                            Dim pos3 As Integer = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") - pos2
-                            SelectedValue = str.Substring(pos2, pos3)
-                            frmNextEdit.cboACTfields.SelectedText = SelectedValue
-                            frmNextEdit.cboACTfields.Text = SelectedValue
+                            Try
+                                frmNextEdit.radACTField.Checked = True
+                                Dim str As String = GridEX1.GetRow.DataRow.Item("LastNumber").ToString
+                                ' For "<<Company>>": pos2 = 0 + 2 = 2 and pos3 = 9 - 2 = 7, so
+                                ' Substring(2, 7) gives "Company".
+                                Dim pos2 As Integer = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") + 2
+                                Dim pos3 As Integer = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") - pos2
+                                SelectedValue = str.Substring(pos2, pos3)
+                                frmNextEdit.cboACTfields.SelectedText = SelectedValue
+                                frmNextEdit.cboACTfields.Text = SelectedValue
 
-                        Catch
-                        End Try
-                    End If
-                End If
-
-                If frmNextEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    '*** Update the template ***
-                    GridEX1.GetRow.DataRow.Item("Description") = frmNextEdit.txtDescription.Text
-
-
-                    ' The order of the writes below decides LastNumber. Field mode drops any text
-                    ' before "<<", Random then clears it, and Static overrides both.
-                    If frmNextEdit.radACTField.Checked Then
-                        GridEX1.GetRow.DataRow.Item("LastNumber") = "<<" & frmNextEdit.cboACTfields.Text & ">>"
-                    Else
-                        GridEX1.GetRow.DataRow.Item("LastNumber") = frmNextEdit.txtNumber.Text
+                            Catch
+                            End Try
+                        End If
                     End If
 
-                    GridEX1.GetRow.DataRow.Item("IsRandom") = frmNextEdit.radRandom.Checked
-                    If (frmNextEdit.radRandom.Checked = True) Then
-                        GridEX1.GetRow.DataRow.Item("LastNumber") = String.Empty
+                    If frmNextEdit.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        '*** Update the template ***
+                        GridEX1.GetRow.DataRow.Item("Description") = frmNextEdit.txtDescription.Text
+
+
+                        ' The order of the writes below decides LastNumber. Field mode keeps any text
+                        ' before "<<", Random then clears it, and Static overrides both.
+                        If frmNextEdit.radACTField.Checked Then
+                            Dim Prefix As String = ""
+                            If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") > 0 And GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") <> -1 Then Prefix = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<"))
+                            GridEX1.GetRow.DataRow.Item("LastNumber") = Prefix & "<<" & frmNextEdit.cboACTfields.Text & ">>"
+                        Else
+                            GridEX1.GetRow.DataRow.Item("LastNumber") = frmNextEdit.txtNumber.Text
+                        End If
+
+                        GridEX1.GetRow.DataRow.Item("IsRandom") = frmNextEdit.radRandom.Checked
+                        If (frmNextEdit.radRandom.Checked = True) Then
+                            GridEX1.GetRow.DataRow.Item("LastNumber") = String.Empty
+                        End If
+                        GridEX1.GetRow.DataRow.Item("RandomLength") = frmNextEdit.numRandom.Value
+                        GridEX1.GetRow.DataRow.Item("IsStatic") = frmNextEdit.RadStatic.Checked
+
+                        If frmNextEdit.RadStatic.Checked Then
+                            GridEX1.GetRow.DataRow.Item("LastNumber") = frmNextEdit.txtNumberStatic.Text
+                            ' Static rows never use a random length, so it is zeroed.
+                            GridEX1.GetRow.DataRow.Item("RandomLength") = 0
+                        End If
+
+
+                        '*** Save the new file ***
+                        DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
+
+                        '*** Reload templates and show them in the temlates gridex ***
+                        RefreshNextNumberList()
+
                     End If
-                    GridEX1.GetRow.DataRow.Item("RandomLength") = frmNextEdit.numRandom.Value
-                    GridEX1.GetRow.DataRow.Item("IsStatic") = frmNextEdit.RadStatic.Checked
-
-                    If frmNextEdit.RadStatic.Checked Then
-                        GridEX1.GetRow.DataRow.Item("LastNumber") = frmNextEdit.txtNumberStatic.Text
-                        ' Static rows never use a random length, so it is zeroed.
-                        GridEX1.GetRow.DataRow.Item("RandomLength") = 0
-                    End If
-
-
-                    '*** Save the new file ***
-                    DataSet1.WriteXml(IncrementalFileNameandPath, XmlWriteMode.WriteSchema)
-
-                    '*** Reload templates and show them in the temlates gridex ***
-                    RefreshNextNumberList()
-
-                End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "UiBtnEdit_Click")
