@@ -189,7 +189,7 @@ Public Class frmResourceSetBuilder
 
         If lbSelected.Items.Count = 0 Then
             MessageBox.Show("Please select at least one item.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            lbAvail.SelectedIndex = 0
+            If lbAvail.Items.Count > 0 Then lbAvail.SelectedIndex = 0
             lbAvail.Focus()
             Return
         End If
