@@ -88,6 +88,7 @@ Public Class frmResourceSets
             form.lbSelected.DisplayMember = "DisplayName"
             form.lbSelected.ValueMember = "Value"
             form.ShowDialog()
+            form.Dispose()
 
             ' Reloads whatever the dialog result was, since the builder may have written a file.
             LoadList()
@@ -144,6 +145,7 @@ Public Class frmResourceSets
         form.lbSelected.DisplayMember = "DisplayName"
         form.lbSelected.ValueMember = "Value"
         form.ShowDialog()
+        form.Dispose()
 
         ' Reloads whatever the dialog result was, since the builder may have written or renamed a
         ' file.

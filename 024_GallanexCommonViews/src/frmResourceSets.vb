@@ -122,6 +122,7 @@ Public Class frmResourceSets
             frmBuilder.lbSelected.DisplayMember = "DisplayName"
             frmBuilder.lbSelected.ValueMember = "Value"
             frmBuilder.ShowDialog()
+            frmBuilder.Dispose()
             ' Reloads whatever the dialog returned, so a saved set shows up.
             LoadList()
         Catch ex As Exception
@@ -199,6 +200,7 @@ Public Class frmResourceSets
         frmBuilder.lbSelected.DisplayMember = "DisplayName"
         frmBuilder.lbSelected.ValueMember = "Value"
         frmBuilder.ShowDialog()
+        frmBuilder.Dispose()
         LoadList()
 
     End Sub

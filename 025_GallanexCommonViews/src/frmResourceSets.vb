@@ -110,6 +110,7 @@ Public Class frmResourceSets
             appointmentEditForm.lbSelected.ValueMember = "Value"
 
             appointmentEditForm.ShowDialog()
+            appointmentEditForm.Dispose()
 
             ' Reloads so a set saved by the builder appears, keeping the selected position.
             LoadList()
@@ -175,6 +176,7 @@ Public Class frmResourceSets
         appointmentEditForm.lbSelected.ValueMember = "Value"
 
         appointmentEditForm.ShowDialog()
+        appointmentEditForm.Dispose()
 
         LoadList()
 
