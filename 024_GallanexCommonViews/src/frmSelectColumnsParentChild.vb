@@ -778,35 +778,36 @@ Public Class frmSelectColumnsParentChild
 
     Private Sub UiBtnAppearance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnAppearance.Click
         Try
-            Dim AppearanceOptions As New Gallanex.Common.GridEx.frmAppearance()
-            AppearanceOptions.Grid = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps
-            AppearanceOptions.AutoRefresh = PreferencesOLP.GetValue("AutoRefresh")
-            AppearanceOptions.AutoRefreshMinutes = PreferencesOLP.GetValue("AutoRefreshMinutes")
-            AppearanceOptions.FilterModeStyle = PreferencesOLP.GetValue("FilterModeStyle")
-            AppearanceOptions.EditHyperLinksON = PreferencesOLP.GetValue("EditHyperLinksON")
+            Using AppearanceOptions As New Gallanex.Common.GridEx.frmAppearance()
+                AppearanceOptions.Grid = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps
+                AppearanceOptions.AutoRefresh = PreferencesOLP.GetValue("AutoRefresh")
+                AppearanceOptions.AutoRefreshMinutes = PreferencesOLP.GetValue("AutoRefreshMinutes")
+                AppearanceOptions.FilterModeStyle = PreferencesOLP.GetValue("FilterModeStyle")
+                AppearanceOptions.EditHyperLinksON = PreferencesOLP.GetValue("EditHyperLinksON")
 
 
-            ' Boolean.ToString.ToUpper gives "TRUE" or "FALSE". For TotalRow, an
-            ' InheritableBoolean, the Default value gives "DEFAULT".
-            AppearanceOptions.ShowGroupByheader = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.GroupByBoxVisible.ToString.ToUpper
-            AppearanceOptions.ShowTotalRow = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow.ToString.ToUpper
+                ' Boolean.ToString.ToUpper gives "TRUE" or "FALSE". For TotalRow, an
+                ' InheritableBoolean, the Default value gives "DEFAULT".
+                AppearanceOptions.ShowGroupByheader = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.GroupByBoxVisible.ToString.ToUpper
+                AppearanceOptions.ShowTotalRow = Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow.ToString.ToUpper
 
-            AppearanceOptions.ShowDialog()
+                AppearanceOptions.ShowDialog()
 
-            ' The grid and the preferences are updated as soon as the appearance dialog closes,
-            ' independent of this dialog's OK or Cancel.
-            Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.GroupByBoxVisible = IIf(AppearanceOptions.ShowGroupByheader = "TRUE", True, False)
-            ' Any answer other than "TRUE", including "DEFAULT", sets TotalRow to False.
-            If AppearanceOptions.ShowTotalRow = "TRUE" Then
-                Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow = InheritableBoolean.True
-            Else
-                Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow = InheritableBoolean.False
-            End If
+                ' The grid and the preferences are updated as soon as the appearance dialog closes,
+                ' independent of this dialog's OK or Cancel.
+                Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.GroupByBoxVisible = IIf(AppearanceOptions.ShowGroupByheader = "TRUE", True, False)
+                ' Any answer other than "TRUE", including "DEFAULT", sets TotalRow to False.
+                If AppearanceOptions.ShowTotalRow = "TRUE" Then
+                    Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow = InheritableBoolean.True
+                Else
+                    Me.UsrViewOpportunityList.usrGridExOpps.GridEX_Opps.TotalRow = InheritableBoolean.False
+                End If
 
-            PreferencesOLP.SetValue("AutoRefresh", AppearanceOptions.AutoRefresh)
-            PreferencesOLP.SetValue("AutoRefreshMinutes", AppearanceOptions.AutoRefreshMinutes)
-            PreferencesOLP.SetValue("FilterModeStyle", AppearanceOptions.FilterModeStyle)
-            PreferencesOLP.SetValue("EditHyperLinksON", AppearanceOptions.EditHyperLinksON)
+                PreferencesOLP.SetValue("AutoRefresh", AppearanceOptions.AutoRefresh)
+                PreferencesOLP.SetValue("AutoRefreshMinutes", AppearanceOptions.AutoRefreshMinutes)
+                PreferencesOLP.SetValue("FilterModeStyle", AppearanceOptions.FilterModeStyle)
+                PreferencesOLP.SetValue("EditHyperLinksON", AppearanceOptions.EditHyperLinksON)
+            End Using
 
 
         Catch Err As Exception
