@@ -41,6 +41,10 @@ Public Class frmSelectGroupCompany
     ''' </summary>
     Private _SelectedEntityType As EntityType = EntityType.Groups
     Private _EntityName As String = String.Empty
+    ''' <summary>
+    ''' True once the all-fields descriptors have been added to the list for the current type.
+    ''' </summary>
+    Private _AllFieldsAdded As Boolean = False
 
 
     ''' <summary>
@@ -278,7 +282,7 @@ Public Class frmSelectGroupCompany
         Try
             'Add all fields to the left grid
             If uichkAllFields.Checked Then
-                If Not HostFramework Is Nothing Then
+                If Not HostFramework Is Nothing AndAlso Not _AllFieldsAdded Then
                     Select Case SelectedEntityType
                         Case EntityType.Users
 
@@ -309,6 +313,7 @@ Public Class frmSelectGroupCompany
 
                             Next
                     End Select
+                    _AllFieldsAdded = True
 
                 End If
 

@@ -32,6 +32,10 @@ Public Class frmSelectGroupCompany
     ''' </summary>
     Private _SelectedEntityType As EntityType = EntityType.Groups
     Private _EntityName As String = String.Empty
+    ''' <summary>
+    ''' True once the all-fields descriptors have been added to the list for the current type.
+    ''' </summary>
+    Private _AllFieldsAdded As Boolean = False
     Friend HostFramework As Act.Framework.ActFramework
 
     '---------------------------------------------------------------------------------
@@ -285,7 +289,7 @@ Public Class frmSelectGroupCompany
     Private Sub RefreshUI()
         Try
             If Me.uichkAllFields.Checked() Then
-                If Me.HostFramework IsNot Nothing Then
+                If Me.HostFramework IsNot Nothing AndAlso Not _AllFieldsAdded Then
                     'loop through and add to the grid
                     Select Case SelectedEntityType
                         Case EntityType.Users
@@ -310,6 +314,7 @@ Public Class frmSelectGroupCompany
 
                             Next
                     End Select
+                    _AllFieldsAdded = True
                 End If
 
                 ' The columns are rebuilt from the now larger descriptor list. Auto-resize is
