@@ -42,9 +42,13 @@ Public Class frmSelectMultiplesOLP
         UsrViewOpportunityList.BindProductList(PreferencesOLP.xmlFileNameOpportunityProductList)
         UsrViewOpportunityList.BindAvailUsers(PreferencesOLP.xmlFileNameOpportunityAvailUsers)
 
-        ' Each call builds a new tree view and adds it to the container, and BringToFront puts the
-        ' newest on top. Because usrProcessTreeView is declared WithEvents, reassigning it moves
-        ' the CheckChanged handler to the new instance.
+        ' Each call replaces the tree view: the previous one is removed and disposed. Because
+        ' usrProcessTreeView is declared WithEvents, reassigning it moves the CheckChanged handler
+        ' to the new instance.
+        If usrProcessTreeView IsNot Nothing Then
+            uiPanelProcessContainer.Controls.Remove(usrProcessTreeView)
+            usrProcessTreeView.Dispose()
+        End If
         usrProcessTreeView = New TriStateTreeView(HostApplication, HostFramework, UsrViewOpportunityList, ImageListCheckStates)
         uiPanelProcessContainer.Controls.Add(usrProcessTreeView)
         usrProcessTreeView.BorderStyle = BorderStyle.None
