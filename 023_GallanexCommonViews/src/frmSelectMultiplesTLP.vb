@@ -46,17 +46,18 @@ Public Class frmSelectMultiplesTLP
                 ' The stored range is parsed with the current culture. It was saved with
                 ' ToShortDateString, so the round trip only holds while the culture stays the
                 ' same.
-                Dim ftmp As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse((PreferencesTLP.GetValue("CurrentDateRangeEnd"))))
-                ' On Cancel the stored range is left as it was.
-                If ftmp.ShowDialog() = DialogResult.OK Then
+                Using ftmp As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse((PreferencesTLP.GetValue("CurrentDateRangeEnd"))))
+                    ' On Cancel the stored range is left as it was.
+                    If ftmp.ShowDialog() = DialogResult.OK Then
 
-                    'If user DOES clickOK then chnage the Preferecne
-                    PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
-                    ' The selected dates are read from shared members on frmDateRange, not from
-                    ' the ftmp instance.
-                    PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
+                        'If user DOES clickOK then chnage the Preferecne
+                        PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
+                        ' The selected dates are read from shared members on frmDateRange, not from
+                        ' the ftmp instance.
+                        PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
 
-                End If
+                    End If
+                End Using
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "GridEX_DateRange_Click")

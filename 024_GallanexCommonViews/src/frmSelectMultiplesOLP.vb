@@ -123,11 +123,12 @@ Public Class frmSelectMultiplesOLP
             ' SelectedItems(0) throws when nothing is selected, and Date.Parse throws when a
             ' stored date is missing or cannot be parsed. Both are caught and logged below.
             If GridEX_DateRange.SelectedItems(0).GetRow().DataRow.key = "Custom..." Then
-                Dim frmDate As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesOLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesOLP.GetValue("CurrentDateRangeEnd")))
-                If frmDate.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    PreferencesOLP.SetValue("CurrentDateRangeStart", frmDateRange.Calendar1SelectedDate.ToShortDateString)
-                    PreferencesOLP.SetValue("CurrentDateRangeEnd", frmDateRange.Calendar2SelectedDate.ToShortDateString)
-                End If
+                Using frmDate As New Gallanex.Common.Utilities.frmDateRange(Date.Parse(PreferencesOLP.GetValue("CurrentDateRangeStart")), Date.Parse(PreferencesOLP.GetValue("CurrentDateRangeEnd")))
+                    If frmDate.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        PreferencesOLP.SetValue("CurrentDateRangeStart", frmDateRange.Calendar1SelectedDate.ToShortDateString)
+                        PreferencesOLP.SetValue("CurrentDateRangeEnd", frmDateRange.Calendar2SelectedDate.ToShortDateString)
+                    End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "GridEX_DateRange_Click")

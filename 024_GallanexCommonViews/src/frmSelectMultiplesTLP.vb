@@ -32,15 +32,16 @@ Public Class frmSelectMultiplesTLP
             If GridEX_DateRange.SelectedItems(0).GetRow().DataRow.key = "Custom..." Then
                 ' Both stored values must parse as dates under the current culture, or the
                 ' Catch logs and the dialog is skipped.
-                Dim dr As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeEnd")))
-                If dr.ShowDialog() = DialogResult.OK Then
-                    'get the data   
-                    Me.PreferencesTLP.SetValue("CurrentDateRangeStart", Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
-                    ' ToShortDateString writes in the current culture, matching the
-                    ' DateTime.Parse read above; changing culture between save and load can
-                    ' break that read.
-                    Me.PreferencesTLP.SetValue("CurrentDateRangeEnd", Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
-                End If
+                Using dr As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse(Me.PreferencesTLP.GetValue("CurrentDateRangeEnd")))
+                    If dr.ShowDialog() = DialogResult.OK Then
+                        'get the data   
+                        Me.PreferencesTLP.SetValue("CurrentDateRangeStart", Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
+                        ' ToShortDateString writes in the current culture, matching the
+                        ' DateTime.Parse read above; changing culture between save and load can
+                        ' break that read.
+                        Me.PreferencesTLP.SetValue("CurrentDateRangeEnd", Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
+                    End If
+                End Using
             End If
         Catch ex As Exception
             Utilities.LogError.Write(ex, "GridEX_DateRange_Click")

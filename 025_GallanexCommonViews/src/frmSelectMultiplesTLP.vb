@@ -50,13 +50,14 @@ Public Class frmSelectMultiplesTLP : Inherits FormGallanex
       If GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key = "Custom..." Then
         ' The stored dates were written with ToShortDateString, so they parse back under the same
         ' culture. A value that fails to parse throws and is logged, and the picker does not open.
-        Dim f As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
-        If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-          ' The chosen dates are read from frmDateRange itself, not from f. They are saved only on
-          ' OK, so Cancel keeps the previous range.
-          PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
-          PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
-        End If
+        Using f As New Gallanex.Common.Utilities.frmDateRange(DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeStart")), DateTime.Parse(PreferencesTLP.GetValue("CurrentDateRangeEnd")))
+          If f.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' The chosen dates are read from frmDateRange itself, not from f. They are saved only on
+            ' OK, so Cancel keeps the previous range.
+            PreferencesTLP.SetValue("CurrentDateRangeStart", Gallanex.Common.Utilities.frmDateRange.Calendar1SelectedDate.ToShortDateString)
+            PreferencesTLP.SetValue("CurrentDateRangeEnd", Gallanex.Common.Utilities.frmDateRange.Calendar2SelectedDate.ToShortDateString)
+          End If
+        End Using
       End If
     Catch ex As Exception
       Utilities.LogError.Write(ex, "GridEX_DateRange_Click")
