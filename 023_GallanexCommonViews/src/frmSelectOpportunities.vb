@@ -225,10 +225,17 @@ Public Class frmSelectOpportunities
                 ' Opportunity.
                 oOpp = CType(gRow.GetRow.DataRow.Row("Opp"), Act.Framework.Opportunities.Opportunity)
 
-                odtOppsTableSelected.Rows.Add(New Object() {oOpp.Created, oOpp.CreateDate, oOpp.DaysOpen, oOpp.EditDate, oOpp.EstimatedCloseDate, _
-                            oOpp.GrossMargin, oOpp.LastEditor, oOpp.LastModified, oOpp.Name, oOpp.OpenDate, oOpp.Probability, _
-                            oOpp.Stage.Process.Name, oOpp.ProductTotal, oOpp.RecordCreator, oOpp.RecordManager, oOpp.Stage.ToString, _
-                            oOpp.State.ToString, oOpp.Status.ToString, oOpp.WeightedTotal, oOpp.ID})
+                ' An opportunity whose ID is already in the selected list is skipped.
+                Dim alreadySelected As Boolean = False
+                For Each oRow As DataRow In odtOppsTableSelected.Rows
+                    If oRow.RowState <> DataRowState.Deleted AndAlso oOpp.ID.Equals(oRow.Item("ID")) Then alreadySelected = True
+                Next
+                If Not alreadySelected Then
+                    odtOppsTableSelected.Rows.Add(New Object() {oOpp.Created, oOpp.CreateDate, oOpp.DaysOpen, oOpp.EditDate, oOpp.EstimatedCloseDate, _
+                                oOpp.GrossMargin, oOpp.LastEditor, oOpp.LastModified, oOpp.Name, oOpp.OpenDate, oOpp.Probability, _
+                                oOpp.Stage.Process.Name, oOpp.ProductTotal, oOpp.RecordCreator, oOpp.RecordManager, oOpp.Stage.ToString, _
+                                oOpp.State.ToString, oOpp.Status.ToString, oOpp.WeightedTotal, oOpp.ID})
+                End If
             Next
 
             ' Binding again makes the grid show the new rows even if it was not bound at load.

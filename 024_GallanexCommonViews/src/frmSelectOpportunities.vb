@@ -173,12 +173,17 @@ Public Class frmSelectOpportunities
             Dim opp As Opportunity = Nothing
 
             For Each gridItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX_Avaliable.SelectedItems
-                ' The row is rebuilt from the stored Opportunity rather than copied. Adding the
-                ' same opportunity again appends another row, because nothing checks for one
-                ' already there.
+                ' The row is rebuilt from the stored Opportunity rather than copied. An
+                ' opportunity whose ID is already in the selected list is skipped.
                 opp = gridItem.GetRow.DataRow.Row.Item("Opp")
-                odtOppsTableSelected.Rows.Add(opp.Created, opp.CreateDate, opp.DaysOpen, opp.EditDate, opp.EstimatedCloseDate, opp.GrossMargin, opp.LastEditor, opp.LastModified, opp.Name, opp.OpenDate, opp.Probability, opp.Stage.Process.Name, _
-                                              opp.ProductTotal, opp.RecordCreator, opp.RecordManager, opp.Stage.ToString, opp.State.ToString, opp.Status.ToString, opp.WeightedTotal, opp.ID)
+                Dim alreadySelected As Boolean = False
+                For Each row As DataRow In odtOppsTableSelected.Rows
+                    If row.RowState <> DataRowState.Deleted AndAlso opp.ID.Equals(row.Item("ID")) Then alreadySelected = True
+                Next
+                If Not alreadySelected Then
+                    odtOppsTableSelected.Rows.Add(opp.Created, opp.CreateDate, opp.DaysOpen, opp.EditDate, opp.EstimatedCloseDate, opp.GrossMargin, opp.LastEditor, opp.LastModified, opp.Name, opp.OpenDate, opp.Probability, opp.Stage.Process.Name, _
+                                                  opp.ProductTotal, opp.RecordCreator, opp.RecordManager, opp.Stage.ToString, opp.State.ToString, opp.Status.ToString, opp.WeightedTotal, opp.ID)
+                End If
             Next
 
             ' Rebinding after the rows are appended makes the selected grid show them.

@@ -184,11 +184,16 @@ Public Class frmSelectOpportunities
                 ' The Opportunity is read from the "Opp" column of the bound DataRow, not rebuilt
                 ' from the displayed cells.
                 ProspectG = CType(row.GetRow.DataRow.Row.Item("Opp"), Opportunity)
-                ' There is no duplicate check, so adding an opportunity that is already selected
-                ' gives it a second row.
-                odtOppsTableSelected.Rows.Add(ProspectG.Created, ProspectG.CreateDate, ProspectG.DaysOpen, ProspectG.EditDate, ProspectG.EstimatedCloseDate, ProspectG.GrossMargin, _
-                            ProspectG.LastEditor, ProspectG.LastModified, ProspectG.Name, ProspectG.OpenDate, ProspectG.Probability, ProspectG.Stage.Process.Name, ProspectG.ProductTotal, ProspectG.RecordCreator, _
-                            ProspectG.RecordManager, ProspectG.Stage.ToString, ProspectG.State.ToString, ProspectG.Status.ToString, ProspectG.WeightedTotal, ProspectG.ID)
+                ' An opportunity whose ID is already in the selected list is skipped.
+                Dim alreadySelected As Boolean = False
+                For Each Selected As DataRow In odtOppsTableSelected.Rows
+                    If Selected.RowState <> DataRowState.Deleted AndAlso ProspectG.ID.Equals(Selected.Item("ID")) Then alreadySelected = True
+                Next
+                If Not alreadySelected Then
+                    odtOppsTableSelected.Rows.Add(ProspectG.Created, ProspectG.CreateDate, ProspectG.DaysOpen, ProspectG.EditDate, ProspectG.EstimatedCloseDate, ProspectG.GrossMargin, _
+                                ProspectG.LastEditor, ProspectG.LastModified, ProspectG.Name, ProspectG.OpenDate, ProspectG.Probability, ProspectG.Stage.Process.Name, ProspectG.ProductTotal, ProspectG.RecordCreator, _
+                                ProspectG.RecordManager, ProspectG.Stage.ToString, ProspectG.State.ToString, ProspectG.Status.ToString, ProspectG.WeightedTotal, ProspectG.ID)
+                End If
             Next
 
             ' Rebinding after every add also binds the grid the first time when nothing was
