@@ -172,7 +172,7 @@ Partial Class frmSettings
         '
         'UiButton2
         '
-        Me.UiButton2.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.UiButton2.DialogResult = System.Windows.Forms.DialogResult.None
         Me.UiButton2.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.UiButton2.Location = New System.Drawing.Point(8, 310)
         Me.UiButton2.Name = "UiButton2"

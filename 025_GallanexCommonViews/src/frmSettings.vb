@@ -14,8 +14,7 @@ Public Class frmSettings
     End Sub
 
     ''' <summary>
-    ''' Its DialogResult is Cancel, so in a modal dialog this click also closes it with Cancel after
-    ''' setting defaults.
+    ''' Sets the defaults and leaves the dialog open, so the user can review them and keep them with Save.
     ''' </summary>
     Private Sub UiButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiButton2.Click
         chkManageMemoryAutomatically.CheckState = CheckState.Checked
