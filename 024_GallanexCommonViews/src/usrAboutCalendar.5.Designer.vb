@@ -596,7 +596,7 @@ Partial Class usrAboutCalendar
         '
         Me.cboDayEndHour.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDayEndHour.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.cboDayEndHour.Items.AddRange(New Object() {"12:00 AM", "1:00 AM", "2:00 AM", "3:00 AM", "4:00 AM", "5:00 AM", "6:00 AM", "7:00 AM", "8:00 AM", "9:00 AM", "10:00 AM", "11:00 AM", "12:00 PM", "1:00 PM", "2:00 PM", "3:00 PM", "4:00 PM", "5:00 PM", "6:00 PM", "7:00 PM", "8:00 PM", "9:00 PM", "10:00 PM", "11:00 PM", "12:00 PM"})
+        Me.cboDayEndHour.Items.AddRange(New Object() {"12:00 AM", "1:00 AM", "2:00 AM", "3:00 AM", "4:00 AM", "5:00 AM", "6:00 AM", "7:00 AM", "8:00 AM", "9:00 AM", "10:00 AM", "11:00 AM", "12:00 PM", "1:00 PM", "2:00 PM", "3:00 PM", "4:00 PM", "5:00 PM", "6:00 PM", "7:00 PM", "8:00 PM", "9:00 PM", "10:00 PM", "11:00 PM", "12:00 AM"})
         Me.cboDayEndHour.Location = New System.Drawing.Point(304, 66)
         Me.cboDayEndHour.Name = "cboDayEndHour"
         Me.cboDayEndHour.Size = New System.Drawing.Size(107, 23)
@@ -620,7 +620,7 @@ Partial Class usrAboutCalendar
         '
         Me.cboDayStartHour.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDayStartHour.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.cboDayStartHour.Items.AddRange(New Object() {"12:00 AM", "1:00 AM", "2:00 AM", "3:00 AM", "4:00 AM", "5:00 AM", "6:00 AM", "7:00 AM", "8:00 AM", "9:00 AM", "10:00 AM", "11:00 AM", "12:00 PM", "1:00 PM", "2:00 PM", "3:00 PM", "4:00 PM", "5:00 PM", "6:00 PM", "7:00 PM", "8:00 PM", "9:00 PM", "10:00 PM", "11:00 PM", "12:00 PM"})
+        Me.cboDayStartHour.Items.AddRange(New Object() {"12:00 AM", "1:00 AM", "2:00 AM", "3:00 AM", "4:00 AM", "5:00 AM", "6:00 AM", "7:00 AM", "8:00 AM", "9:00 AM", "10:00 AM", "11:00 AM", "12:00 PM", "1:00 PM", "2:00 PM", "3:00 PM", "4:00 PM", "5:00 PM", "6:00 PM", "7:00 PM", "8:00 PM", "9:00 PM", "10:00 PM", "11:00 PM", "12:00 AM"})
         Me.cboDayStartHour.Location = New System.Drawing.Point(304, 40)
         Me.cboDayStartHour.Name = "cboDayStartHour"
         Me.cboDayStartHour.Size = New System.Drawing.Size(107, 23)
