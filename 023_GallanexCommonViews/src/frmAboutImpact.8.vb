@@ -114,6 +114,8 @@ Partial Public Class frmAboutImpact
 
             Catch ex As Exception
                 LogError.Write(ex, "ToolKitDesigner.ShowDialog")
+            Finally
+                oDesigner.Dispose()
             End Try
 
         Catch ex As Exception

@@ -298,7 +298,7 @@ Partial Public Class frmDesignerCal
             Dim o As ObjectNamed = CType(lstOrder.SelectedItem, ObjectNamed)
             Dim TempIndex As Integer = lstOrder.SelectedIndex
             ' Moving down stops at the last item.
-            If TempIndex < lstOrder.Items.Count - 1 Then
+            If TempIndex >= 0 AndAlso TempIndex < lstOrder.Items.Count - 1 Then
                 lstOrder.Items.Remove(o)
                 lstOrder.Items.Insert(TempIndex + 1, o)
                 lstOrder.SelectedIndex = TempIndex + 1

@@ -98,6 +98,7 @@ Partial Public Class usrAboutCalendar
             oForm.lbSelected.ValueMember = "Value"
 
             oForm.ShowDialog()
+            oForm.Dispose()
 
             ' Runs however the dialog closed, so the sets and the list always reflect what is on
             ' disk now.
@@ -145,8 +146,8 @@ Partial Public Class usrAboutCalendar
             oColumn = lbOrder.SelectedItem
 
             iTarget = lbOrder.SelectedIndex
-            ' Stops on the last row. Example: with 5 items, index 4 cannot move down.
-            If iTarget >= lbOrder.Items.Count - 1 Then Exit Sub
+            ' Stops on the last row and on no selection (-1). Example: with 5 items, index 4 cannot move down.
+            If iTarget < 0 OrElse iTarget >= lbOrder.Items.Count - 1 Then Exit Sub
 
             iIndex = iTarget + 1
             lbOrder.Items.Remove(oColumn)
@@ -440,7 +441,9 @@ Partial Public Class usrAboutCalendar
                 End If
 
             Catch ex As Exception
-
+                LogError.Write(ex, "ToolKitDesigner")
+            Finally
+                oDES.Dispose()
             End Try
 
         Catch ex As Exception

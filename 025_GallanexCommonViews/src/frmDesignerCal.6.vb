@@ -299,7 +299,7 @@ Partial Public Class frmDesignerCal
         Try
             Dim Current As ObjectNamed = Me.lstOrder.SelectedItem
             Dim curIndex As Integer = Me.lstOrder.SelectedIndex
-            If curIndex < Me.lstOrder.Items.Count - 1 Then
+            If curIndex >= 0 AndAlso curIndex < Me.lstOrder.Items.Count - 1 Then
                 Me.lstOrder.Items.Remove(Current)
                 Me.lstOrder.Items.Insert(curIndex + 1, Current)
                 Me.lstOrder.SelectedIndex = curIndex + 1
