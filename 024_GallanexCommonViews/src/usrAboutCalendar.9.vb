@@ -313,6 +313,7 @@ Partial Public Class usrAboutCalendar
         Dim frmAboutImpact As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, PreferencesToolkit)
         ' ShowDialog is modal, so this handler blocks until the window is closed.
         frmAboutImpact.ShowDialog()
+        frmAboutImpact.Dispose()
     End Sub
 
 
@@ -324,6 +325,7 @@ Partial Public Class usrAboutCalendar
         ' PluginMode is passed on so the admin window can act on the mode this control was given.
         Dim frmAboutImpact As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
         frmAboutImpact.ShowDialog()
+        frmAboutImpact.Dispose()
     End Sub
 
 End Class

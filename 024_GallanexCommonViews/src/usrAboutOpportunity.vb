@@ -253,6 +253,7 @@ Public Class usrAboutOpportunity
 
         Dim _view As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
         _view.ShowDialog()
+        _view.Dispose()
 
     End Sub
 
@@ -260,6 +261,7 @@ Public Class usrAboutOpportunity
 
         Dim _view As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
         _view.ShowDialog()
+        _view.Dispose()
 
     End Sub
 

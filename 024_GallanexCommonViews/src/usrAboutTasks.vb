@@ -729,11 +729,13 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
   Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
     Dim oMore As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, PreferencesToolkit)
     oMore.ShowDialog()
+    oMore.Dispose()
   End Sub
 
   Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
     Dim oAdmin As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
     oAdmin.ShowDialog()
+    oAdmin.Dispose()
   End Sub
 
 #End Region
