@@ -320,7 +320,7 @@ Partial Public Class usrAboutCalendar
             AddHandler GridEX_Google.CellValueChanged, AddressOf GridEX_Google_CellValueChanged
             AddHandler GridEX_Google.LoadingRow, AddressOf GridEX_Google_LoadingRow
         Catch ex As Exception
-
+            LogError.Write(ex, "frmAbout:BindGoogleCalendar")
         End Try
 
     End Sub
