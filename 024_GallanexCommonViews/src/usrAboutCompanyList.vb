@@ -167,11 +167,13 @@ Partial Public Class usrAboutCompanyList
     Private Sub lnkLoadedAssemblies_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
         Dim frmAboutImpactMore As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, Nothing)
         frmAboutImpactMore.ShowDialog()
+        frmAboutImpactMore.Dispose()
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(sender As System.Object, e As System.EventArgs) Handles uiBtnAdminPanel.Click
         Dim frmAboutImpactAdminModule As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
         frmAboutImpactAdminModule.ShowDialog()
+        frmAboutImpactAdminModule.Dispose()
     End Sub
 
     Private Sub uiChkSharePreferences_CheckedChanged(sender As Object, e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
