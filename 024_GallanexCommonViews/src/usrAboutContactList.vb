@@ -152,13 +152,15 @@ Public Class usrAboutContactList
     End Sub
 
     Private Sub lnkLoadedAssemblies_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
-        Dim frm As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
-        frm.ShowDialog()
+        Using frm As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(sender As Object, e As EventArgs) Handles uiBtnAdminPanel.Click
-        Dim frm As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
-        frm.ShowDialog()
+        Using frm As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
+            frm.ShowDialog()
+        End Using
 
     End Sub
 
