@@ -155,13 +155,15 @@ Public Class usrAboutGroupList
     End Sub
 
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
-        Dim frmAboutImpactMore As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
-        frmAboutImpactMore.ShowDialog()
+        Using frmAboutImpactMore As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
+            frmAboutImpactMore.ShowDialog()
+        End Using
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
-        Dim frmAboutImpactAdminModule As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
-        frmAboutImpactAdminModule.ShowDialog()
+        Using frmAboutImpactAdminModule As New frmAboutImpactAdminModule(Me.HostApplication, Me.HostFramework, Me.PluginMode)
+            frmAboutImpactAdminModule.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
