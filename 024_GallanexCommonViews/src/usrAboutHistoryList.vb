@@ -130,13 +130,15 @@ Public Class usrAboutHistoryList
     End Sub
 
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
-        Dim frmMore As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, Nothing)
-        frmMore.ShowDialog()
+        Using frmMore As New frmAboutImpactMore(HostApplication, HostFramework, Nothing, Nothing)
+            frmMore.ShowDialog()
+        End Using
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
-        Dim frmAdmin As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
-        frmAdmin.ShowDialog()
+        Using frmAdmin As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
+            frmAdmin.ShowDialog()
+        End Using
     End Sub
 
     Private Sub uiChkSharePreferences_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiChkSharePreferences.CheckedChanged
