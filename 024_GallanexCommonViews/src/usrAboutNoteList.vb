@@ -155,14 +155,16 @@ Partial Public Class usrAboutNoteList
     End Sub
 
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
-        Dim frmAbout As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
-        frmAbout.ShowDialog()
+        Using frmAbout As New frmAboutImpactMore(Me.HostApplication, Me.HostFramework, Nothing, Nothing)
+            frmAbout.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
-        Dim optfrm As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
-        optfrm.ShowDialog()
+        Using optfrm As New frmAboutImpactAdminModule(HostApplication, HostFramework, PluginMode)
+            optfrm.ShowDialog()
+        End Using
 
     End Sub
 
