@@ -26,6 +26,7 @@ Public Class usrAboutOpportunity
         Me.HostApplication = HostApplication
         Me.HostFramework = HostFramework
         Me.PreferencesOLP = PreferencesOLP
+        Me.PluginMode = PluginMode
         Me.ApplicationMode = ApplicationMode
 
         ' Standalone mode hides the master switch and the registration tab. Every other mode shows
