@@ -207,7 +207,19 @@ Partial Public Class usrGridExGeneric
                             'If a string then add as a condition and HIGHLIGHT
                             Case Act.Framework.Database.FieldDataType.GUIDSTR, Act.Framework.Database.FieldDataType.EXTENDCHAR, Act.Framework.Database.FieldDataType.CHAR, Act.Framework.Database.FieldDataType.ALPHA
                                 If Not _IsDate Then
+                                    Dim FilterCondition1 As New Janus.Windows.GridEX.GridEXFilterCondition
+                                    FilterCondition1 = New Janus.Windows.GridEX.GridEXFilterCondition(Column, Janus.Windows.GridEX.ConditionOperator.Contains, Me.TextBox1.Text)
+                                    FilterCondition.AddCondition(Janus.Windows.GridEX.LogicalOperator.Or, FilterCondition1)
 
+                                    Dim FormatCondition As New Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition(System.Drawing.Color.Black)
+                                    FormatCondition.Column = Column
+                                    FormatCondition.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains
+                                    FormatCondition.Value1 = Me.TextBox1.Text
+                                    FormatCondition.FormatStyle.BackColor = Color.Yellow
+                                    FormatCondition.TargetColumn = Column
+                                    FormatCondition.Enabled = True
+                                    FormatCondition.Catagory = "TEMPORARY_HIGHLIGHT_CONDITION"
+                                    GridEX.RootTable.FormatConditions.Add(FormatCondition)
                                 Else
                                     'Handles Date Searching for Anything Containing a Date...to be made better?
                                     Dim FilterCondition1 As New Janus.Windows.GridEX.GridEXFilterCondition
