@@ -474,7 +474,7 @@ Public Class usrGridExOpps
         Dim s As String = ""
     End Sub
     Private Sub GridEX_Opps_ApplyingFilter(ByVal sender As Object, ByVal e As CancelEventArgs) Handles GridEX_Opps.ApplyingFilter
-        If CType(sender, Janus.Windows.GridEX.GridEX).Row = 5 Then
+        If CType(sender, Janus.Windows.GridEX.GridEX).Row = -2 Then
             ApplyFilter(Me.GridEX_Opps)
         End If
     End Sub
@@ -668,7 +668,6 @@ Public Class usrGridExOpps
         Try
 
             If Me.UsrViewOpportunityList.DeleteOpportunities(CType(sender, Janus.Windows.GridEX.GridEX)) = True Then
-                CType(sender, Janus.Windows.GridEX.GridEX).Delete()
                 e.Cancel = False
             Else
                 e.Cancel = True
