@@ -501,11 +501,11 @@ Public Class usrGridEXActivities
     If GridExActivities.SelectionMode = SelectionMode.MultipleSelection Then
       If e.Button = Windows.Forms.MouseButtons.Left Then
         Dim vGRidEx As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
-        Dim vRow As Short = vGRidEx.RowPositionFromPoint(e.X, e.Y)
+        Dim vRow As Integer = vGRidEx.RowPositionFromPoint(e.X, e.Y)
         ' While the left button is held in multi-select mode, the row under the pointer is added
-        ' once more than one row is already selected and the row is not yet among them. Position 0
-        ' and negative positions are never added, and positions above 32,767 overflow the Short.
-        If vRow > 0 Then
+        ' once more than one row is already selected and the row is not yet among them. Negative
+        ' positions (no row) are never added.
+        If vRow >= 0 Then
           Dim blnSor As Boolean = True
           For Each dc As GridEXSelectedItem In GridExActivities.SelectedItems
             If dc.Position = vRow Then blnSor = False

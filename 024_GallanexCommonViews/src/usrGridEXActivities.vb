@@ -370,11 +370,9 @@ Public Class usrGridEXActivities
                 Dim gr As Janus.Windows.GridEX.GridEX
 
                 gr = sender
-                ' Int16 holds positions up to 32767. A larger position raises an
-                ' OverflowException, and this handler has no Try.
-                Dim PositionMouse As Int16 = gr.RowPositionFromPoint(e.X, e.Y)
+                Dim PositionMouse As Integer = gr.RowPositionFromPoint(e.X, e.Y)
 
-                If PositionMouse > 0 Then 'Do not try to add the (New) row
+                If PositionMouse >= 0 Then 'Negative positions are no row
                     Dim gxSelRow As Janus.Windows.GridEX.GridEXSelectedItem
                     Dim AddNew As Boolean = True
                     For Each gxSelRow In GridExActivities.SelectedItems

@@ -94,10 +94,10 @@ Public Class usrGridEXInvitations
             If e.Button = Windows.Forms.MouseButtons.Left Then
 
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
-                Dim rowIndex As Short = CShort(grid.RowPositionFromPoint(e.X, e.Y))
+                Dim rowIndex As Integer = grid.RowPositionFromPoint(e.X, e.Y)
 
-                ' Positions below 1 are skipped, so the first row is never added by dragging.
-                If rowIndex > 0 Then
+                ' Negative positions (no row) are skipped.
+                If rowIndex >= 0 Then
 
                     Dim canSelect As Boolean = True
                     For Each item As GridEXSelectedItem In GridEX_Invitations.SelectedItems

@@ -71,15 +71,15 @@ Partial Public Class usrGridExGeneric
 
     ''' <summary>
     ''' Not connected by Handles. In multiple selection, a left click adds the clicked row unless
-    ''' that position is already selected; positions of 0 or less are ignored.
+    ''' that position is already selected; negative positions (no row) are ignored.
     ''' </summary>
     Private Sub GridEXSubEntity_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Try
             If Me.GridEX.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection Then
                 If e.Button = Windows.Forms.MouseButtons.Left Then
-                    Dim RowPosition As Short = CShort(Me.GridEX.RowPositionFromPoint(e.X, e.Y))
-                    If RowPosition > 0 Then
+                    Dim RowPosition As Integer = Me.GridEX.RowPositionFromPoint(e.X, e.Y)
+                    If RowPosition >= 0 Then
 
                         Dim AddItem As Boolean = True
                         For Each Key As Janus.Windows.GridEX.GridEXSelectedItem In GridEX.SelectedItems

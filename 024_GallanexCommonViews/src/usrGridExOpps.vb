@@ -547,13 +547,13 @@ Public Class usrGridExOpps
     Private Sub GridEX_Opps_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         ' Extends a multiple selection while the left button is held over rows. Positions are
-        ' added only when above 0 and when more than one row is already selected; rows already
-        ' selected are skipped. The cast to Short throws for positions above 32767.
+        ' added only when 0 or above and when more than one row is already selected; rows already
+        ' selected are skipped.
         If Me.GridEX_Opps.SelectionMode = Janus.Windows.GridEX.SelectionMode.MultipleSelection Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
-                Dim pos As Short = CType(grid.RowPositionFromPoint(e.X, e.Y), Short)
-                If pos > 0 Then
+                Dim pos As Integer = grid.RowPositionFromPoint(e.X, e.Y)
+                If pos >= 0 Then
                     Dim check As Boolean = True
                     For Each item As Janus.Windows.GridEX.GridEXSelectedItem In Me.GridEX_Opps.SelectedItems
                         If item.Position = pos Then check = False

@@ -44,10 +44,10 @@ Public Class usrGridExSubEntity
             If e.Button = System.Windows.Forms.MouseButtons.Left Then
                 'dont change item selection when right button is clicked
                 Dim grid As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
-                ' CShort throws OverflowException for row positions above 32767.
-                Dim position As Short = CShort(grid.RowPositionFromPoint(e.X, e.Y))
+                ' Integer holds every row position the grid can return.
+                Dim position As Integer = grid.RowPositionFromPoint(e.X, e.Y)
 
-                If position > 0 Then
+                If position >= 0 Then
                     'only do it if a row was clicked
                     'apply to item if click happened on an already selected item
                     Dim addSelection As Boolean = True

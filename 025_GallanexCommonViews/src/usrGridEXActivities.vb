@@ -386,9 +386,9 @@ Partial Public Class usrGridEXActivities
             'Do Nothing
         ElseIf e.Button = Windows.Forms.MouseButtons.Left Then
             Dim grd As Janus.Windows.GridEX.GridEX = CType(sender, Janus.Windows.GridEX.GridEX)
-            Dim RowIndex As Short = grd.RowPositionFromPoint(e.X, e.Y)
-            ' Positions of 0 or less are never added by dragging.
-            If RowIndex > 0 Then
+            Dim RowIndex As Integer = grd.RowPositionFromPoint(e.X, e.Y)
+            ' Negative positions (no row) are never added by dragging.
+            If RowIndex >= 0 Then
                 Dim Add As Boolean = True
                 Dim item As Janus.Windows.GridEX.GridEXSelectedItem
                 For Each item In Me.GridExActivities.SelectedItems
