@@ -180,8 +180,8 @@ Partial Public Class usrViewGeneric
   End Sub
 
   ''' <summary>
-  ''' ColumnName arrives as "&lt;ENTITY&gt; &lt;column&gt;", for example "NOTE NOTE_DATE". It is
-  ''' only used to read the grid caption. AliasText becomes the saved tag.
+  ''' ColumnName arrives as "&lt;ENTITY&gt; &lt;column&gt;", for example "NOTE NOTE_DATE". The
+  ''' grid caption is read from the column keyed by AliasText. AliasText becomes the saved tag.
   ''' </summary>
   Private Sub GridEX_DateRange_AddMenu(ByVal AliasText As String, ByVal ColumnName As String)
     Try
@@ -196,7 +196,7 @@ Partial Public Class usrViewGeneric
         ' Any exception skips this entry only; it is logged and the rest of the menu is still
         ' built.
         If Not (y Is Nothing) Then
-          x.Text = usrGridExGeneric.GridEX.RootTable.Columns(ColumnName).Caption
+          x.Text = usrGridExGeneric.GridEX.RootTable.Columns(AliasText).Caption
         Else
           x.Text = AliasText
         End If
