@@ -44,7 +44,7 @@ Partial Public Class UsrViewCalendar
                 Me.SuperToolTip.HideActiveToolTip()
 
                 oA = Me.Schedule1.GetAppointmentAt(e.X, e.Y)
-                If Not (oA Is Nothing) Then
+                If Not (oA Is Nothing) AndAlso TypeOf oA.Tag Is Activity Then
 
                     Dim oAct As Activity = oA.Tag
                     ' Private activities are masked unless the logged-in user is the
@@ -65,6 +65,8 @@ Partial Public Class UsrViewCalendar
                             "Time:          " & oAct.OccurTime.ToShortTimeString & vbLf & _
                             "Duration :    " & oAct.Duration & vbLf & _
                             "Location :    " & oAct.Location
+                        Else
+                            oA.Description = String.Empty
                         End If
 
                         If Not (Me.PreferencesCVP.GetValue("Schedule.SuperTooltip.SwitchExtended") = "FALSE") Then
@@ -293,6 +295,16 @@ Partial Public Class UsrViewCalendar
 
             End If
 
+            ' The rule conditions an earlier call joined carry their rule's key; they are
+            ' removed, so a disabled rule leaves the filter and the rules are not joined again.
+            ' The user's own filter (frmFilterCalendar's, which has no key) stays.
+            If Not FilterCondtionOutofView Is Nothing Then
+                For i As Integer = FilterCondtionOutofView.Conditions.Count - 1 To 0 Step -1
+                    If Not FilterCondtionOutofView.Conditions(i).Key Is Nothing Then FilterCondtionOutofView.RemoveCondition(FilterCondtionOutofView.Conditions(i))
+                Next
+                If Not FilterCondtionOutofView.Key Is Nothing Then FilterCondtionOutofView = Nothing
+            End If
+
             Dim RulesFound As Boolean = False
             For Each row As DataRow In oDSCalendarFilters.Tables("Rules").Rows
 
@@ -304,7 +316,9 @@ Partial Public Class UsrViewCalendar
                         FilterCondtionOutofView = New ScheduleFilterCondition(Me.Schedule1.Fields.Item(row("TargetColumn")), CInt(row("ConditionOperator")), row("Value1"), row("Value2"))
                         FilterCondtionOutofView.Key = row("Key")
                     Else
-                        FilterCondtionOutofView.AddCondition(Janus.Windows.Schedule.LogicalOperator.AndOp, New ScheduleFilterCondition(Me.Schedule1.Fields.Item(row("TargetColumn")), CInt(row("ConditionOperator")), row("Value1"), row("Value2")))
+                        Dim RuleCondition As New ScheduleFilterCondition(Me.Schedule1.Fields.Item(row("TargetColumn")), CInt(row("ConditionOperator")), row("Value1"), row("Value2"))
+                        RuleCondition.Key = row("Key")
+                        FilterCondtionOutofView.AddCondition(Janus.Windows.Schedule.LogicalOperator.AndOp, RuleCondition)
                     End If
 
                 End If
@@ -315,12 +329,11 @@ Partial Public Class UsrViewCalendar
             If ScheduleView = ScheduleView.WorkWeek Or ScheduleView = ScheduleView.Week Then
                 For Each oSap As ScheduleAppointment In Schedule1.Appointments
                     If oSap.GetValue("ACTIVITY IsBanner") = True Then
+                        ' The condition keeps appointments whose isBanner value is False.
+                        Me.MyBannerFilter = New ScheduleFilterCondition(Me.Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                         If Not FilterCondtionOutofView Is Nothing Then
                             FilterCondtionOutofView.AddCondition(Janus.Windows.Schedule.LogicalOperator.AndOp, Me.MyBannerFilter)
                         Else
-                            ' The condition keeps appointments whose isBanner value is False.
-                            ' It is stored in MyBannerFilter for later calls.
-                            Me.MyBannerFilter = New ScheduleFilterCondition(Me.Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                             FilterCondtionOutofView = Me.MyBannerFilter
                         End If
                         ' The banner condition is added once, however many banner appointments
@@ -344,7 +357,12 @@ Partial Public Class UsrViewCalendar
                 oNewSFC.Value2 = FilterCondtionOutofView.Value2
                 oNewSFC.ValueField1 = FilterCondtionOutofView.ValueField1
                 oNewSFC.ValueField2 = FilterCondtionOutofView.ValueField2
+                For Each ChildFC As ScheduleFilterCondition In FilterCondtionOutofView.Conditions
+                    oNewSFC.AddCondition(ChildFC.LogicalOperator, ChildFC)
+                Next
                 Me.Schedule1.FilterCondition = oNewSFC
+            Else
+                Me.Schedule1.FilterCondition = Nothing
             End If
 
         Catch ex As Exception
