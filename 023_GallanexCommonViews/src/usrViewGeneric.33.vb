@@ -226,6 +226,7 @@ Partial Public Class usrViewGeneric
           If IncomingCriteriaHasEntityName = True Then
             frmProgress.Close()
           End If
+          frmProgress.Dispose()
         End Try
 
         If ds.Tables.Count > 0 Then

@@ -123,7 +123,7 @@ Partial Public Class usrViewGeneric
                     ' The progress form is shown only above 1000 rows, for example at 1001
                     ' rows but not at 1000.
                     lShow = IIf(dsResults.Tables(0).Rows.Count > 1000, True, False)
-                    Dim x As New frmProgressBar
+                    Using x As New frmProgressBar
                     x.Text = "Collapsing Rows (Show one row per record is ON)"
                     If lShow Then
                         ' The maximum equals the row count because the loop performs one step
@@ -164,6 +164,7 @@ Partial Public Class usrViewGeneric
                         dsResults.Tables(0).Rows.Remove(r)
                     Next
                     If lShow Then x.Close()
+                    End Using
                 End If
 
                 If SQLSelectDistinct = True Then

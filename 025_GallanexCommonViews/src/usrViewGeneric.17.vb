@@ -162,7 +162,7 @@ Partial Public Class usrViewGeneric
                     Dim WhereString As String = EntityName & " " & EntityName & "ID"
                     Dim RowCountGreaterThan1000 As Boolean
                     ' The progress form is shown only above 1000 rows; with 1000 or fewer it is
-                    ' created but never shown or closed.
+                    ' created but never shown. It is disposed either way.
                     RowCountGreaterThan1000 = IIf(localDataSet.Tables(0).Rows.Count > 1000, True, False)
 
                     Dim ProgressBar As New frmProgressBar
@@ -213,6 +213,7 @@ Partial Public Class usrViewGeneric
                         If RowCountGreaterThan1000 = True Then
                             ProgressBar.Close()
                         End If
+                        ProgressBar.Dispose()
                     End Try
 
                 End If
