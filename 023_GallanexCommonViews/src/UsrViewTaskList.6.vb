@@ -379,10 +379,10 @@ Partial Public Class UsrViewTaskList
                     d1 = Date.Today
                     d2 = Date.Today.AddDays(31).Subtract(New TimeSpan(1))
                 Case "Today and Last 7 days"
-                    d1 = Date.Today.AddDays(-7).Subtract(New TimeSpan(1))
+                    d1 = Date.Today.AddDays(-7)
                     d2 = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case "Today and Last 30 days"
-                    d1 = Date.Today.AddDays(-30).Subtract(New TimeSpan(1))
+                    d1 = Date.Today.AddDays(-30)
                     d2 = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case "Last Week"
                     ' Last Week and Next Week take the host's current week and shift both ends by

@@ -174,44 +174,44 @@ Partial Public Class usrViewGeneric
                     End If
                 Case "13" 'Past7 (From now)
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = (Date.Today.ToUniversalTime.AddDays(-7)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.ToUniversalTime.AddDays(-7)
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        dtStart = (Date.Today.AddDays(-7)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.AddDays(-7)
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "14" 'Past30
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = (Date.Today.ToUniversalTime.AddDays(-30)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.ToUniversalTime.AddDays(-30)
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        ' Thirty days back, minus one tick, puts the start at 23:59:59.9999999 on
-                        ' the day before. With today as 31 May, that is 30 April 23:59:59.9999999.
-                        dtStart = (Date.Today.AddDays(-30)).Subtract(New TimeSpan(1))
+                        ' Thirty days back puts the start at midnight. With today as 31 May, that is
+                        ' 1 May 00:00:00.
+                        dtStart = Date.Today.AddDays(-30)
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "15" 'Past30
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = (Date.Today.ToUniversalTime.AddDays(-30)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.ToUniversalTime.AddDays(-30)
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        dtStart = (Date.Today.AddDays(-30)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.AddDays(-30)
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "16" 'Past90
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = (Date.Today.ToUniversalTime.AddDays(-90)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.ToUniversalTime.AddDays(-90)
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        dtStart = (Date.Today.AddDays(-90)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.AddDays(-90)
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "17" 'Past180
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME" Then
-                        dtStart = (Date.Today.ToUniversalTime.AddDays(-180)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.ToUniversalTime.AddDays(-180)
                         dtEnd = (Date.Today.ToUniversalTime.AddDays(1)).Subtract(New TimeSpan(1))
                     Else
-                        dtStart = (Date.Today.AddDays(-180)).Subtract(New TimeSpan(1))
+                        dtStart = Date.Today.AddDays(-180)
                         dtEnd = (Date.Today.AddDays(1)).Subtract(New TimeSpan(1))
                     End If
                 Case "18"

@@ -103,12 +103,11 @@ Partial Public Class UsrViewTaskList
                     StartDate = Today
                     EndDate = Today.AddDays(31).Subtract(New System.TimeSpan(1))
                 Case "Today and Last 7 days"
-                    ' Starting one tick before midnight seven days back puts the start at the last
-                    ' instant of the eighth day back.
-                    StartDate = Today.AddDays(-7).Subtract(New System.TimeSpan(1))
+                    ' The start is midnight seven days back.
+                    StartDate = Today.AddDays(-7)
                     EndDate = Today.AddDays(1).Subtract(New System.TimeSpan(1))
                 Case "Today and Last 30 days"
-                    StartDate = Today.AddDays(-30).Subtract(New System.TimeSpan(1))
+                    StartDate = Today.AddDays(-30)
                     EndDate = Today.AddDays(1).Subtract(New System.TimeSpan(1))
                 Case "Last Week"
                     Me.HostApplication.UIActivityManager.CurrentWeek(StartDate, EndDate) 'Reposition to the same week and subtract 7 days

@@ -192,13 +192,12 @@ Partial Public Class UsrViewOpportunityList
                     evDateStart = Date.Parse(strDateStart)
                     evDateEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case "Today and Last 7 days"
-                    ' The start is one tick before midnight seven days ago, e.g. on the 10th the
-                    ' range starts one tick before the 3rd begins and ends at the close of the
-                    ' 10th.
-                    evDateStart = Date.Today.AddDays(-7).Subtract(New TimeSpan(1))
+                    ' The start is midnight seven days ago, e.g. on the 10th the range starts as
+                    ' the 3rd begins and ends at the close of the 10th.
+                    evDateStart = Date.Today.AddDays(-7)
                     evDateEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case "Today and Last 30 days"
-                    evDateStart = Date.Today.AddDays(-30).Subtract(New TimeSpan(1))
+                    evDateStart = Date.Today.AddDays(-30)
                     evDateEnd = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case "Last Week"
                     ' The current week bounds come from the host and are moved back seven days.

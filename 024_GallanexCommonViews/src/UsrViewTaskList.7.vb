@@ -131,11 +131,11 @@ Partial Public Class UsrViewTaskList
             ElseIf selected = "Today and Next 30 days" Then
                 StartDate = DateTime.Today : EndDate = DateTime.Today.AddDays(31).Subtract(New TimeSpan(1))
             ElseIf selected = "Today and Last 7 days" Then
-                ' Subtracting one tick moves the start into the day before: today 10 March gives a
-                ' start of 2 March 23:59:59.9999999.
-                StartDate = DateTime.Today.AddDays(-7).Subtract(New TimeSpan(1)) : EndDate = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
+                ' The start is midnight seven days back: today 10 March gives a start of 3 March
+                ' 00:00.
+                StartDate = DateTime.Today.AddDays(-7) : EndDate = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
             ElseIf selected = "Today and Last 30 days" Then
-                StartDate = DateTime.Today.AddDays(-30).Subtract(New TimeSpan(1)) : EndDate = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
+                StartDate = DateTime.Today.AddDays(-30) : EndDate = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
             ElseIf selected = "Last Week" Then
                 ' The week bounds come from the host's current week and are shifted back seven
                 ' days, so the week start follows the host rather than a fixed weekday.

@@ -107,12 +107,11 @@ Partial Public Class UsrViewTaskList
                         EndDate = (Date.Today.AddDays(31) - New System.TimeSpan(1))
 
                     Case "Today and Last 7 days"
-                        ' Starts one tick before 00:00 seven days back, which is the last tick of
-                        ' the eighth day back.
-                        StartDate = (Date.Today.AddDays(-7) - New System.TimeSpan(1))
+                        ' Starts at 00:00 seven days back.
+                        StartDate = Date.Today.AddDays(-7)
                         EndDate = (Date.Today.AddDays(1) - New System.TimeSpan(1))
                     Case "Today and Last 30 days"
-                        StartDate = (Date.Today.AddDays(-30) - New System.TimeSpan(1))
+                        StartDate = Date.Today.AddDays(-30)
                         EndDate = (Date.Today.AddDays(1) - New System.TimeSpan(1))
                     Case "Last Week"
                         'start date and end of the week

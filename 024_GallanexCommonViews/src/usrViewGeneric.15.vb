@@ -32,8 +32,8 @@ Partial Public Class usrViewGeneric
             Dim dteStart As DateTime = Date.Now
 
             'Default text values for dates, will be updated later if not using these
-            Dim strStartDate As String = "1/1/1753 12:00:00 AM"
-            Dim strEndDate As String = "1/1/9999 11:59:59 PM"
+            Dim strStartDate As String = "1753-01-01T00:00:00"
+            Dim strEndDate As String = "9999-01-01T23:59:59"
 
             '************************************
             'Custom Code Section
@@ -89,13 +89,13 @@ Partial Public Class usrViewGeneric
                     dteStart = Date.Today
                     dteEnd = Date.Today.AddDays(31) - New TimeSpan(1)
                 ElseIf strListName = "Today and Last 7 days" Then
-                    ' Start is one tick before midnight seven days back. For 10 June the start is
-                    ' 2 June 23:59:59.9999999 and the end is the last tick of 10 June.
-                    dteStart = Date.Today.AddDays(-7) - New TimeSpan(1)
+                    ' Start is midnight seven days back. For 10 June the start is
+                    ' 3 June 00:00:00 and the end is the last tick of 10 June.
+                    dteStart = Date.Today.AddDays(-7)
                     dteEnd = Date.Today.AddDays(1) - New TimeSpan(1)
                 ElseIf strListName = "Today and Last 30 days" Then
-                    ' Same pattern with 30 days. For 10 June the start is 10 May 23:59:59.9999999.
-                    dteStart = Date.Today.AddDays(-30) - New TimeSpan(1)
+                    ' Same pattern with 30 days. For 10 June the start is 11 May 00:00:00.
+                    dteStart = Date.Today.AddDays(-30)
                     dteEnd = Date.Today.AddDays(1) - New TimeSpan(1)
 
                     'The following uses the DateRange functional to determine the absolute dates start & enddate
@@ -206,11 +206,11 @@ Partial Public Class usrViewGeneric
                             ' saved.
                             Me.usrSubEntityItemEditGallanex.Validate()
 
-                            ' Only the Added, Deleted and Unchanged states lead to a save. Any
+                            ' Only the Added, Deleted and Modified states lead to a save. Any
                             ' other state skips it and leaves the row as it is.
                             If CType(EntityBindingSource.Current, CustomSubEntityGallanex).State = Act.Framework.EntityState.Added Or _
                                CType(EntityBindingSource.Current, CustomSubEntityGallanex).State = Act.Framework.EntityState.Deleted Or _
-                               CType(EntityBindingSource.Current, CustomSubEntityGallanex).State = Act.Framework.EntityState.Unchanged Then
+                               CType(EntityBindingSource.Current, CustomSubEntityGallanex).State = Act.Framework.EntityState.Modified Then
 
                                 Dim Cancel As Boolean = usrSubEntityItemEditGallanex.SaveChanges(True)
 

@@ -96,12 +96,12 @@ Partial Public Class UsrViewTaskList
                     current = DateTime.Today
                     current1 = DateTime.Today.AddDays(31).Subtract(New TimeSpan(1))
                 Case Is = "Today and Last 7 days"
-                    ' The start is one tick before midnight seven days back: if today is day 10,
-                    ' the window starts at day 2 23:59:59.9999999.
-                    current = DateTime.Today.AddDays(-7).Subtract(New TimeSpan(1))
+                    ' The start is midnight seven days back: if today is day 10, the window starts
+                    ' at day 3 00:00.
+                    current = DateTime.Today.AddDays(-7)
                     current1 = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case Is = "Today and Last 30 days"
-                    current = DateTime.Today.AddDays(-30).Subtract(New TimeSpan(1))
+                    current = DateTime.Today.AddDays(-30)
                     current1 = DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
                 Case Is = "Last Week"
                     ' Both ends come from CurrentWeek and are then moved by the same 7 days, so

@@ -207,21 +207,20 @@ Partial Public Class usrViewGeneric
 
                 ElseIf sDateRange = "Today and Last 7 days" Then
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
-                        dtStartDate = Date.Today.ToUniversalTime.AddDays(-7).Subtract(New TimeSpan(1))
+                        dtStartDate = Date.Today.ToUniversalTime.AddDays(-7)
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(1).Subtract(New TimeSpan(1))
                     Else
-                        dtStartDate = Date.Today.AddDays(-7).Subtract(New TimeSpan(1))
+                        dtStartDate = Date.Today.AddDays(-7)
                         dtEndDate = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                     End If
 
                 ElseIf sDateRange = "Today and Last 30 days" Then
                     If HostApplication.CurrentViewName = "Act.UI.ITaskView" AndAlso (PreferencesEntity.GetValue(EntityName & ".Filter.CurrentDateField").ToUpper <> "START_DATE_TIME") Then
-                        ' Starting one tick before midnight thirty days back includes that whole
-                        ' day.
-                        dtStartDate = Date.Today.ToUniversalTime.AddDays(-30).Subtract(New TimeSpan(1))
+                        ' Starting at midnight thirty days back includes that whole day.
+                        dtStartDate = Date.Today.ToUniversalTime.AddDays(-30)
                         dtEndDate = Date.Today.ToUniversalTime.AddDays(1).Subtract(New TimeSpan(1))
                     Else
-                        dtStartDate = Date.Today.AddDays(-30).Subtract(New TimeSpan(1))
+                        dtStartDate = Date.Today.AddDays(-30)
                         dtEndDate = Date.Today.AddDays(1).Subtract(New TimeSpan(1))
                     End If
 
