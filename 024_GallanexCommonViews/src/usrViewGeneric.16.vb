@@ -30,8 +30,8 @@ Partial Public Class usrViewGeneric
         Try
             Cursor.Current = Cursors.WaitCursor
             ' Host handlers are detached while the new item is created, so host record changes
-            ' made here do not trigger a refresh mid-add. They are reattached at the end of
-            ' the accepted path.
+            ' made here do not trigger a refresh mid-add. They are reattached when the method
+            ' ends, on every path.
             Me.RemoveHostAppplicationHandlers()
 
             'Fire Before New Event
@@ -322,6 +322,7 @@ Partial Public Class usrViewGeneric
                             'ONLY allcated by reference so that any changes made inside this function will reflect changes 
                             'interms of form rectangle back to the calling pointer.
                             AddHandler CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                            Try
 
                             ' EventAddNew is forwarded as EventNew only while this call runs.
                             ' The handler is removed right after.
@@ -338,7 +339,9 @@ Partial Public Class usrViewGeneric
                                 Me.usrGridExGeneric.GridEX.Row = Me.EntityBindingSource.Position
                             End If
 
-                            RemoveHandler CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                            Finally
+                                RemoveHandler CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                            End Try
                         End If
 
 
@@ -349,7 +352,6 @@ Partial Public Class usrViewGeneric
                         RaiseEvent EventAfterNew(iCSN, iCSNArg)
                 End Select
 
-                Me.AddHostAppplicationHandlers()
             End If
 
         Catch iExPM As Act.Framework.PermissionDeniedException
@@ -357,6 +359,8 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(iExPM.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "SubItemNew")
+        Finally
+            Me.AddHostAppplicationHandlers()
         End Try
         Cursor.Current = Cursors.Default
     End Sub
@@ -405,6 +409,7 @@ Partial Public Class usrViewGeneric
                 ' cancelled.
                 RemoveHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                 Me.GridEXRemoveHandlers()
+                Try
 
                 'Fire Before Edit Event
                 iCSNArg = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity)
@@ -503,8 +508,10 @@ Partial Public Class usrViewGeneric
 
                 End If
 
-                AddHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
-                Me.GridEXAddHandlers()
+                Finally
+                    AddHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                    Me.GridEXAddHandlers()
+                End Try
             End If
 
             ' Runs on every path that reaches here, including a Nothing item or a cancelled

@@ -409,6 +409,7 @@ Partial Public Class usrViewGeneric
                                 ' would keep this instance alive and forward later additions
                                 ' from other views as well.
                                 AddHandler Gallanex.Common.Classes.CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                                Try
 
                                 EntitySub = CustomSubEntity.SubEntityItemAddToBindingSource _
                          ( _
@@ -454,7 +455,9 @@ Partial Public Class usrViewGeneric
                                     frmSubEntityItemEditGallanex = Nothing
                                 End If
 
-                                RemoveHandler Gallanex.Common.Classes.CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                                Finally
+                                    RemoveHandler Gallanex.Common.Classes.CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
+                                End Try
 
                         End Select
                         ' This is raised even when no item was created, for example when the

@@ -75,6 +75,7 @@ Partial Public Class usrViewGeneric
 
             ' Handle Handlers
             GridEXRemoveHandlers()
+            Try
 
             ' Handlers of EventBeforeEdit can set Cancel on these args. The current binding-source
             ' item is passed as well as the item being edited.
@@ -248,6 +249,7 @@ Partial Public Class usrViewGeneric
 
             End If
 
+            Finally
             If HostApplicationType = GallanexEnumorators.HostApplicationType.Relate Then
                 ' Removing first keeps repeated edits from stacking another copy of the
                 ' contact-changed handler.
@@ -257,6 +259,7 @@ Partial Public Class usrViewGeneric
 
             'Handle Handlers
             GridEXAddHandlers()
+            End Try
 
             If intReturn = DialogResult.OK Or intReturn = DialogResult.Yes Then
                 ' add handler here to handler row index position
