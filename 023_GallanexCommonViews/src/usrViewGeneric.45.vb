@@ -440,6 +440,7 @@ Partial Public Class usrViewGeneric
                         Next
 
                         cEntity = Nothing
+                        Try
                         For Each oCurId As Guid In EntityIDS
                             cEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(oCurId, Me.EntityManager)
 
@@ -469,7 +470,9 @@ Partial Public Class usrViewGeneric
                         AddGridEXHandlers()
                         AddHostAppplicationHandlers()
 
-                        oProgressBar.Close()
+                        Finally
+                            oProgressBar.Close()
+                        End Try
 
 
                         If NeedtoRefresh = True Then

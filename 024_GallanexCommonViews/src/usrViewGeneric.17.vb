@@ -57,7 +57,7 @@ Partial Public Class usrViewGeneric
                 Case ACTTableName.Note
                     NoteDelete()
                 Case ACTTableName.CustomSubEntity
-                    SubItemDelete(True)
+                    Return SubItemDelete(True)
             End Select
 
         Catch GridEXPermissionException As Act.Framework.PermissionDeniedException
@@ -110,6 +110,7 @@ Partial Public Class usrViewGeneric
                             End If
 
                             Dim bSuccess As Boolean = False
+                            Try
                             Dim oGridEXRow As GridEXSelectedItem
                             For Each oGridEXRow In Me.usrGridExGeneric.GridEX.SelectedItems
                                 If oGridEXRow.RowType = Janus.Windows.GridEX.RowType.Record Then
@@ -141,7 +142,9 @@ Partial Public Class usrViewGeneric
                                 End If
                             Next
 
-                            oProgressBar.Close()
+                            Finally
+                                oProgressBar.Close()
+                            End Try
                             ' Callers that delete in bulk can pass False and refresh once
                             ' themselves.
                             If NeedtoRefresh Then RefreshList()

@@ -634,6 +634,7 @@ Partial Public Class usrViewGeneric
                 ' IDs are gathered first and each record is fetched again by GUID. Deleting
                 ' through EntityBindingSource therefore cannot shift the list being walked, and a
                 ' record that is already gone yields Nothing and is skipped.
+                Try
                 For Each ID As Guid In aryIDList
                     cCustomSubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ID, EntityManager)
 
@@ -674,8 +675,10 @@ Partial Public Class usrViewGeneric
 
                 Next
 
-                ' Close runs even when the window was never shown.
-                oProgressBar.Close()
+                Finally
+                    ' Close runs even when the window was never shown, and also after an error.
+                    oProgressBar.Close()
+                End Try
                 If NeedtoRefresh Then RefreshList()
 
                 Return blnResult
