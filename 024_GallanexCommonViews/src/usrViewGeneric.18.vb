@@ -114,8 +114,8 @@ Partial Public Class usrViewGeneric
 
 			''============================================================
 			''========================= View Mode ========================
-			If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Administrator) _
- Or HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Manager) = True Then
+			If HostFramework.IsLoggedOn AndAlso (HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Administrator) _
+ Or HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Manager) = True) Then
 				' Only administrators and managers get their toolbar layout written. This matches
 				' LoadPreferences, which lets only those roles customise the toolbar.
 				ToolbarFunctions.ToolbarSaveLayout(ToolbarFileName, UiCommandManager1)
@@ -224,8 +224,8 @@ Partial Public Class usrViewGeneric
 				ToolbarFunctions.ToolbarLoadLayout(ToolbarFileName, ToolbarFactoryFileName, UiCommandManager1, IIf(HostApplication Is Nothing, False, True))
 				' Administrators and managers may customise the toolbar; all other roles have
 				' every customise option turned off.
-				If HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Administrator) _
-				  Or HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Manager) = True Then
+				If HostFramework.IsLoggedOn AndAlso (HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Administrator) _
+				  Or HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord).Role.Equals(HostFramework.Roles.Role_Manager) = True) Then
 					uiToolbarV4.AllowCustomize = Janus.Windows.UI.InheritableBoolean.True
 					uiToolbarV4.ShowCustomizeButton = Janus.Windows.UI.InheritableBoolean.True
 					uiToolbarV4.ShowAddRemoveButton = Janus.Windows.UI.InheritableBoolean.True
