@@ -359,7 +359,7 @@ Partial Public Class usrViewGeneric
 
         Try
 
-            Dim objfrmOpenFilters As New frmOpenFilters(HostApplication, HostFramework, Me.EntityViewMode, EntityTabMode, Me.HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName)
+            Using objfrmOpenFilters As New frmOpenFilters(HostApplication, HostFramework, Me.EntityViewMode, EntityTabMode, Me.HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName)
 
             If objfrmOpenFilters.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 objfrmOpenFilters.Hide()
@@ -382,6 +382,8 @@ Partial Public Class usrViewGeneric
                 Return Windows.Forms.DialogResult.OK
 
             End If
+
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "OpenFilters")
@@ -466,13 +468,15 @@ Partial Public Class usrViewGeneric
             ' only when the dialog returns OK.
             SavePreferences()
 
-            Dim ofrmAbout As New frmAboutTables(HostApplication, HostFramework, 10, oDSSubEntities, 1, 1, "", "", Preferences)
+            Using ofrmAbout As New frmAboutTables(HostApplication, HostFramework, 10, oDSSubEntities, 1, 1, "", "", Preferences)
 
             If ofrmAbout.ShowDialog(HostApplication) = DialogResult.OK Then
 
                 LoadPreferences()
 
             End If
+
+            End Using
 
         Catch ex As Exception
 
@@ -730,7 +734,7 @@ Partial Public Class usrViewGeneric
         RemoveHandler Me.usrGridExGeneric.GridEX.ClientSizeChanged, AddressOf GridEX_ClientSizeChanged
         RemoveHandler Me.usrGridExGeneric.GridEX.DragLeave, AddressOf GridEX_DragLeave
 
-        RemoveHandler Me.usrGridExGeneric.GridEX.ColumnMoved, AddressOf GridEX1_ColumnMoved
+        RemoveHandler Me.usrGridExGeneric.GridEX.ColumnMoved, AddressOf GridEX_ColumnMoved
 
         RemoveHandler Me.usrGridExGeneric.GridEX.RegionChanged, AddressOf GridEX_RegionChanged
         RemoveHandler Me.usrGridExGeneric.GridEX.SizeChanged, AddressOf GridEX_SizeChanged
