@@ -147,6 +147,7 @@ Partial Class usrViewGeneric
                     Dim SortArray(vCount - 1) As SortCriteria
                     If Me.usrGridExGeneric.GridEX.RootTable.SortKeys.Count = 0 Then Return Nothing
                     Dim vSortCriteria As SortCriteria
+                    Dim vSortPos As Integer = 0
 
                     For Each col As GridEXSortKey In Me.usrGridExGeneric.GridEX.RootTable.SortKeys
                         If col.Column.DataMember.ToUpper.StartsWith(EntityName.ToUpper & " ") = True Then
@@ -158,7 +159,8 @@ Partial Class usrViewGeneric
                                 Else
                                     vSortCriteria = New SortCriteria(DirectCast(col.Column.Tag, System.ComponentModel.PropertyDescriptor), System.ComponentModel.ListSortDirection.Descending)
                                 End If
-                                SortArray(col.Index) = vSortCriteria
+                                SortArray(vSortPos) = vSortCriteria
+                                vSortPos = vSortPos + 1
                             End If
                         End If
                     Next
