@@ -356,7 +356,7 @@ Partial Public Class usrViewGeneric
                                     ' string, and only when the value is a date.
                                     If cell.Column.FormatString <> String.Empty Then
                                         If IsDate(cell.Value) Then
-                                            cell.Text = DirectCast(cell.Value, Date).ToString(cell.Column.FormatString)
+                                            cell.Text = CDate(cell.Value).ToString(cell.Column.FormatString)
                                         End If
                                     End If
                             End Select
