@@ -277,7 +277,7 @@ Partial Public Class usrViewGeneric
                                                     cCell.Column.ButtonDisplayMode = Janus.Windows.GridEX.CellButtonDisplayMode.Always
                                                 End If
                                             Case Act.Framework.Database.FieldDataType.LargeText
-                                                If CurrentCompanyFieldDescriptor.GetValue(CType(CurrentSubEntityItem, dcl.CustomSubEntityGallanex).GetCompanies(Nothing).Item(0)) IsNot Nothing Then
+                                                If CurrentCompanyFieldDescriptor.GetValue(CurrentCompanyList.Item(0)) IsNot Nothing Then
                                                     cCell.Text = RTF.ConvertRTFtoTXT(CStr(CurrentCompanyFieldDescriptor.GetValue(CurrentCompanyList.Item(0))), RTFTextBox)
                                                     ' Value mirrors the plain text, so both hold the
                                                     ' same string.
@@ -569,9 +569,14 @@ Partial Public Class usrViewGeneric
                 cRow.EndEdit()
             End If
         Catch ex As Exception
-            ' An exception that reaches here skips EndEdit and leaves the remaining cells of
-            ' this row unfilled.
+            ' An exception that reaches here leaves the remaining cells of this row unfilled,
+            ' and the row edit is ended here.
             LogError.Write(ex, "FormatRow")
+            Try
+                If cRow IsNot Nothing AndAlso cRow.RowType = Janus.Windows.GridEX.RowType.Record Then cRow.EndEdit()
+            Catch exEnd As Exception
+                LogError.Write(exEnd, "FormatRow:EndEdit")
+            End Try
         End Try
 
 

@@ -1606,8 +1606,13 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             ' Errors outside the per-section handlers end the filling of the current row and
-            ' are logged here.
+            ' are logged here; the row edit is ended here.
             Gallanex.Common.Utilities.LogError.Write(ex, "PopulateGridExRow")
+            Try
+                If cRow IsNot Nothing AndAlso cRow.RowType = Janus.Windows.GridEX.RowType.Record Then cRow.EndEdit()
+            Catch exEnd As Exception
+                Gallanex.Common.Utilities.LogError.Write(exEnd, "PopulateGridExRow:EndEdit")
+            End Try
         End Try
 
     End Sub
