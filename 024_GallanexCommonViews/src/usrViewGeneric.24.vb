@@ -230,12 +230,12 @@ Partial Public Class usrViewGeneric
 
                     Case ACTTableName.Companies
 
-                        ActivityEdit()
+                        GoToCompany()
                     Case ACTTableName.Contacts
-                        HistoryEdit()
+                        GoToCompany()
                     Case ACTTableName.Groups
 
-                        NoteEdit()
+                        GoToCompany()
                     Case ACTTableName.Opportunties
                         GoToCompany()
 
@@ -247,12 +247,12 @@ Partial Public Class usrViewGeneric
                         GroupEdit()
 
                     Case ACTTableName.Companies
-                        ActivityEdit()
+                        GoToGroup()
                     Case ACTTableName.Contacts
-                        HistoryEdit()
+                        GoToGroup()
                     Case ACTTableName.Groups
 
-                        NoteEdit()
+                        GoToGroup()
                     Case ACTTableName.Opportunties
                         GoToGroup()
 
@@ -264,12 +264,12 @@ Partial Public Class usrViewGeneric
                         OpportunityEdit()
 
                     Case ACTTableName.Companies
-                        ActivityEdit()
+                        GoToOpportunity()
                     Case ACTTableName.Contacts
-                        HistoryEdit()
+                        GoToOpportunity()
                     Case ACTTableName.Groups
 
-                        NoteEdit()
+                        GoToOpportunity()
                     Case ACTTableName.Opportunties
                         GoToOpportunity()
 
