@@ -96,7 +96,7 @@ Partial Public Class usrViewGeneric
 
                             ' The current record is set and highlighted only when it differs, so
                             ' selecting the same record again does not scan the host grid again.
-                            If HostApplication.ApplicationState.CurrentContact.ID <> contact.ID Then
+                            If HostApplication.ApplicationState.CurrentContact Is Nothing OrElse HostApplication.ApplicationState.CurrentContact.ID <> contact.ID Then
                                 'set the current Contact
                                 HostApplication.ApplicationState.CurrentContact = contact
 
@@ -326,15 +326,18 @@ Partial Public Class usrViewGeneric
                     ' GridEXAddHandlers surround them so the rebuild runs while those handlers are
                     ' detached.
                     GridEXRemoveHandlers()
-                    usrGridExGeneric.GridEX.SelectedItems.Clear()
+                    Try
+                        usrGridExGeneric.GridEX.SelectedItems.Clear()
 
-                    ' The grid selection is rebuilt from TagModeList, so in tag mode the visible
-                    ' selection is the accumulated tag set and not just the last click.
-                    For Each o As Object In TagModeList
-                        usrGridExGeneric.GridEX.SelectedItems.Add(CInt(o))
-                    Next
+                        ' The grid selection is rebuilt from TagModeList, so in tag mode the visible
+                        ' selection is the accumulated tag set and not just the last click.
+                        For Each o As Object In TagModeList
+                            usrGridExGeneric.GridEX.SelectedItems.Add(CInt(o))
+                        Next
 
-                    GridEXAddHandlers()
+                    Finally
+                        GridEXAddHandlers()
+                    End Try
 
                 Else
 

@@ -52,7 +52,7 @@ Partial Public Class usrViewGeneric
                         Dim contact As Act.Framework.Contacts.Contact = GetContact(usrGridExGeneric.GridEX.GetRow)
                         ' Nothing is set or scrolled when the row is already the host's current
                         ' contact.
-                        If HostApplication.ApplicationState.CurrentContact.ID <> contact.ID Then
+                        If HostApplication.ApplicationState.CurrentContact Is Nothing OrElse HostApplication.ApplicationState.CurrentContact.ID <> contact.ID Then
                             ' Outside split-screen mode the current contact is left alone, but the
                             ' host list below is still moved.
                             If SplitScreenModeContact = True Then
@@ -304,15 +304,17 @@ Partial Public Class usrViewGeneric
 
                     'First unhook event handlers
                     GridEXRemoveHandlers()
+                    Try
+                        usrGridExGeneric.GridEX.SelectedItems.Clear()
 
-                    usrGridExGeneric.GridEX.SelectedItems.Clear()
-
-                    ' The grid selection becomes exactly the tagged positions.
-                    For Each row In TagModeList
-                        usrGridExGeneric.GridEX.SelectedItems.Add(row)
-                    Next
-                    'Set up selection handlers again
-                    GridEXAddHandlers()
+                        ' The grid selection becomes exactly the tagged positions.
+                        For Each row In TagModeList
+                            usrGridExGeneric.GridEX.SelectedItems.Add(row)
+                        Next
+                    Finally
+                        'Set up selection handlers again
+                        GridEXAddHandlers()
+                    End Try
                 Else
                     ' Hiding tag mode drops all tags, so showing it again starts from none.
                     TagModeList.Clear()
