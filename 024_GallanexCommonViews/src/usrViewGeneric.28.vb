@@ -139,8 +139,8 @@ Partial Public Class usrViewGeneric
 
                 Case mnuEntityNew.Key
                     Call SubItemNew()
-                    ' A new item does not trigger the deferred reload.
-                    RefreshAfter = False
+                    ' A new item reloads the list afterwards through RefreshAfter.
+                    RefreshAfter = True
 
                 Case mnuEntityEdit.Key
                     Call SubItemEdit()
@@ -521,8 +521,8 @@ Partial Public Class usrViewGeneric
                     End If
 
                 Case mnuViewBoth.Key
-                    If SplitContainerGetViewMode() <> SplitterMode.DetailsOnly Then
-                        Call Me.SplitContainerSetViewMode(SplitterMode.DetailsOnly, True)
+                    If SplitContainerGetViewMode() <> SplitterMode.SplitScreen Then
+                        Call Me.SplitContainerSetViewMode(SplitterMode.SplitScreen, True)
                     End If
 
                 Case mnuNavBack.Key
