@@ -485,8 +485,8 @@ Partial Public Class usrViewGeneric
         End Try
     End Sub
     ''' <summary>
-    ''' This mirrors ExpandRows. It needs a group, exits after offering Group By, and ignores
-    ''' errors.
+    ''' This mirrors ExpandRows: it needs a group and exits after offering Group By. Errors
+    ''' are logged.
     ''' </summary>
     Private Sub CollpaseRows()
         Try
@@ -503,6 +503,7 @@ Partial Public Class usrViewGeneric
                 usrGridExGeneric.GridEX.CollapseCards()
             End If
         Catch ex As Exception
+            LogError.Write(ex, "CollpaseRows")
         End Try
     End Sub
 

@@ -65,7 +65,7 @@ Partial Public Class usrViewGeneric
             End If
 
         Catch ex As Exception
-
+            LogError.Write(ex, "CollpaseRows")
         End Try
 
 
@@ -234,7 +234,7 @@ Partial Public Class usrViewGeneric
             Me.usrGridExGeneric.GridEX.Delete()
 
             ' Update the tags if the count is less than 1000
-            If Me.HostApplication.ApplicationState.CurrentContactList.Count < 1000 Then
+            If Me.HostApplication IsNot Nothing AndAlso Me.HostApplication.ApplicationState.CurrentContactList.Count < 1000 Then
                 ' This refresh runs only while the host's current contact list has fewer than 1000
                 ' entries. Above that, tags are left cleared and the host list keeps its old
                 ' contents.
@@ -496,8 +496,8 @@ Partial Public Class usrViewGeneric
 
     Private Sub mnuQuery_Popup(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuQuery.Popup
 
-        ' The menu shows "Hide Filter Row" only when FilterMode is Manual.
-        If Me.usrGridExGeneric.GridEX.FilterMode = FilterMode.Manual Then
+        ' The menu shows "Hide Filter Row" only when FilterMode is Automatic.
+        If Me.usrGridExGeneric.GridEX.FilterMode = FilterMode.Automatic Then
             Me.mnuQueryFilterRow.Text = "Hide Filter Row"
         Else
             Me.mnuQueryFilterRow.Text = "Show Filter Row"

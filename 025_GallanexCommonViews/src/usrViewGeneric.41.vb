@@ -493,7 +493,7 @@ Partial Public Class usrViewGeneric
 
 
         Catch ex As Exception
-
+            LogError.Write(ex, "CollpaseRows")
         End Try
     End Sub
 
