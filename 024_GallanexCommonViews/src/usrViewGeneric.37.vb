@@ -434,7 +434,7 @@ Partial Public Class usrViewGeneric
             Dim ComCustomFields As New UICommand(BaseTeamCommand)
             ComCustomFields.Text = ProperCase(FieldName)
             ComCustomFields.TagString = PickListName
-            If PreferencesEntity.GetValue(EntityName & ".Filter.CurrentCustom1Picklist") = PickListName Then
+            If PreferencesEntity.GetValue(EntityName & ".Filter.CurrentCustom1Picklist") = PickListName.Replace("/", "_") Then
                 ComCustomFields.Checked = InheritableBoolean.True
             End If
 
