@@ -400,7 +400,7 @@ Partial Public Class usrViewGeneric
     Private Sub GridEX_YesNo_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridEX_YesNo.MouseDown, GridEX_YesNoDetails.MouseDown
         If e.Button = MouseButtons.Right Then
             Dim Zone As Janus.Windows.GridEX.GridArea
-            Zone = GridEX_AvailUsers.HitTest(e.X, e.Y)
+            Zone = CType(sender, Janus.Windows.GridEX.GridEX).HitTest(e.X, e.Y)
             If (Zone = Janus.Windows.GridEX.GridArea.Caption) Then
                 Exit Sub
             End If
