@@ -616,7 +616,7 @@ Partial Public Class usrViewGeneric
 
                 End If
             Else
-                GridExSaveLayouts(Me.PreferencesEntity.PreferenceFolder & Me.CurrentGridExLayoutFileNameBothView, Me.usrGridExGeneric.GridEX)
+                GridExSaveLayouts(Me.PreferencesEntity.PreferenceFolder & Me.CurrentGridExLayoutFileNameListView, Me.usrGridExGeneric.GridEX)
 
             End If
         Catch ex As Exception
