@@ -428,23 +428,24 @@ Partial Public Class usrViewGeneric
                     Case ACTTableName.COMPANY ' Companies
                         Dim fieldDescriptor As CompanyFieldDescriptor = GetCompanyFieldDescriptorByANY(ColumnName, HostFramework)
                         If Not (fieldDescriptor Is Nothing) Then
-                            ' The alias is the column name used in the query. If no descriptor is
-                            ' found, ReportColumnName stays empty.
-                            ReportColumnName = fieldDescriptor.Alias
+                            ' The alias, or the display name when no alias is set, is the column
+                            ' name used in the query. If no descriptor is found, ReportColumnName
+                            ' stays empty.
+                            ReportColumnName = If(String.IsNullOrEmpty(fieldDescriptor.Alias), fieldDescriptor.DisplayName, fieldDescriptor.Alias)
                             sortActFieldType = fieldDescriptor.ACTFieldType
                         End If
 
                     Case ACTTableName.CONTACT ' Contacts
                         Dim fieldDescriptor As ContactFieldDescriptor = GetContactFieldDescriptorByANY(ColumnName, HostFramework)
                         If Not (fieldDescriptor Is Nothing) Then
-                            ReportColumnName = fieldDescriptor.Alias
+                            ReportColumnName = If(String.IsNullOrEmpty(fieldDescriptor.Alias), fieldDescriptor.DisplayName, fieldDescriptor.Alias)
                             sortActFieldType = fieldDescriptor.ACTFieldType
                         End If
 
                     Case ACTTableName.CONTACT_CONTACT 'Contact Based
                         Dim fieldDescriptor As ContactFieldDescriptor = GetContactFieldDescriptorByANY(ColumnName, HostFramework)
                         If Not (fieldDescriptor Is Nothing) Then
-                            ReportColumnName = fieldDescriptor.Alias
+                            ReportColumnName = If(String.IsNullOrEmpty(fieldDescriptor.Alias), fieldDescriptor.DisplayName, fieldDescriptor.Alias)
                             sortActFieldType = fieldDescriptor.ACTFieldType
                         Else
                             ' Only contact-to-contact falls back to the raw saved name when no
@@ -458,14 +459,14 @@ Partial Public Class usrViewGeneric
                         ' Custom Sub Entity
                         Dim fieldDescriptor As CustomEntityFieldDescriptor = GetFieldDescriptorByANYString(ColumnName, EntityManager)
                         If Not (fieldDescriptor Is Nothing) Then
-                            ReportColumnName = fieldDescriptor.Alias
+                            ReportColumnName = If(String.IsNullOrEmpty(fieldDescriptor.Alias), fieldDescriptor.DisplayName, fieldDescriptor.Alias)
                             sortActFieldType = fieldDescriptor.ACTFieldType
                         End If
 
                     Case ACTTableName.GROUP ' Groups
                         Dim fieldDescriptor As GroupFieldDescriptor = GetGroupFieldDescriptorByANY(ColumnName, HostFramework)
                         If Not (fieldDescriptor Is Nothing) Then
-                            ReportColumnName = fieldDescriptor.Alias
+                            ReportColumnName = If(String.IsNullOrEmpty(fieldDescriptor.Alias), fieldDescriptor.DisplayName, fieldDescriptor.Alias)
                             sortActFieldType = fieldDescriptor.ACTFieldType
                         End If
 
