@@ -43,9 +43,10 @@ Partial Public Class usrViewGeneric
                     Throw New Exception("OpenCustomizeColumns Error: DatabasesType is not supported. Type=" & Me.HostTableName.ToString)
             End Select
 
-            GridEXAddHandlers()
         Catch ex As Exception
             LogError.Write(ex, "LayoutAddColumns")
+        Finally
+            GridEXAddHandlers()
         End Try
     End Sub
 
@@ -89,6 +90,7 @@ Partial Public Class usrViewGeneric
 
         Catch ex As Exception
             LogError.Write(ex, "LayoutAddColumnsDefault")
+            GridEXAddHandlers()
         End Try
     End Sub
 
@@ -163,7 +165,7 @@ Partial Public Class usrViewGeneric
             Next
 
             'Set the selected
-            If iCurrentIndex > Me.UiCommandManager1.Commands(Me.mnuLayoutGridexDropDown.Key).GetUIComboBox.Items.Count Then
+            If iCurrentIndex >= Me.UiCommandManager1.Commands(Me.mnuLayoutGridexDropDown.Key).GetUIComboBox.Items.Count Then
                 ' An index past the end is clamped to the last item. Otherwise the index of
                 ' the matching file is used, or the index selected before the list was cleared
                 ' if no file matched.
@@ -238,7 +240,7 @@ Partial Public Class usrViewGeneric
             Next
 
             'Set the selected
-            If iCurrentIndex > Me.UiCommandManager1.Commands(Me.mnuLayoutDetailsDropDown.Key).GetUIComboBox.Items.Count Then
+            If iCurrentIndex >= Me.UiCommandManager1.Commands(Me.mnuLayoutDetailsDropDown.Key).GetUIComboBox.Items.Count Then
                 Me.UiCommandManager1.Commands(Me.mnuLayoutDetailsDropDown.Key).GetUIComboBox.SelectedIndex = Me.UiCommandManager1.Commands(Me.mnuLayoutDetailsDropDown.Key).GetUIComboBox.Items.Count - 1
             Else
                 Me.UiCommandManager1.Commands(Me.mnuLayoutDetailsDropDown.Key).GetUIComboBox.SelectedIndex = iCurrentIndex
@@ -447,7 +449,7 @@ Partial Public Class usrViewGeneric
     ''' RandomNumber(10) gives 0 to 9. Equal bounds return that value.
     ''' </summary>
     Public Function RandomNumber(ByVal MaxNumber As Integer, Optional ByVal MinNumber As Integer = 0) As Integer
-        Dim r As Random = New Random(Now.Millisecond)
+        Static r As Random = New Random(Now.Millisecond)
         Dim TMPNumber As Integer
         If MinNumber > MaxNumber Then
             TMPNumber = MinNumber

@@ -345,9 +345,10 @@ Partial Public Class usrViewGeneric
                         Throw New Exception("OpenCustomizeColumns Error: DatabasesType is not supported. Type=" & HostTableName.ToString)
                 End Select
             End If
-            GridEXAddHandlers()
         Catch ex As Exception
             LogError.Write(ex, "LayoutAddColumnsFieldDescriptors")
+        Finally
+            GridEXAddHandlers()
         End Try
     End Sub
 
@@ -400,6 +401,7 @@ Partial Public Class usrViewGeneric
             End If
         Catch ex As Exception
             LogError.Write(ex, "LayoutAddColumnsDefault")
+            GridEXAddHandlers()
         End Try
     End Sub
 

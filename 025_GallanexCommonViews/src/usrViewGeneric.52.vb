@@ -154,7 +154,7 @@ Partial Public Class usrViewGeneric
 
     Public Function RandomNumber(ByVal MaxNumber As Integer, Optional ByVal MinNumber As Integer = 0) As Integer
 
-        Dim myRandom As New Random(DateTime.Now.Millisecond)
+        Static myRandom As New Random(DateTime.Now.Millisecond)
 
         'Note: MaxNumber must be greater than MinNumber.
         'If it is not, adjust for programmer error by reversing the order.
