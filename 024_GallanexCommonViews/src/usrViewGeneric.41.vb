@@ -111,9 +111,11 @@ Partial Public Class usrViewGeneric
                             usrSubEntityItemEditGallanex = New usrSubEntityItemEditGallanex(HostFramework, EntityViewMode, EntityTabMode, EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName, ParentEntityCode)
                         End If
                     End If
-                    SplitContainer1.Panel1.Controls.Add(usrSubEntityItemEditGallanex)
-                    usrSubEntityItemEditGallanex.Dock = DockStyle.Fill
-                    usrSubEntityItemEditGallanex.BringToFront()
+                    If usrSubEntityItemEditGallanex IsNot Nothing Then
+                        SplitContainer1.Panel1.Controls.Add(usrSubEntityItemEditGallanex)
+                        usrSubEntityItemEditGallanex.Dock = DockStyle.Fill
+                        usrSubEntityItemEditGallanex.BringToFront()
+                    End If
                     Cursor.Current = SaveCursor
                 End If
             End If
@@ -204,7 +206,9 @@ Partial Public Class usrViewGeneric
             ' The splitter moves only here, on mouse up; during the drag only the pending value
             ' changes. SplitterDistance throws for an out-of-range value, and that is logged
             ' below.
-            SplitContainer1.SplitterDistance = m_SplitterDistance
+            If m_SplitterDistance > 0 Then
+                SplitContainer1.SplitterDistance = m_SplitterDistance
+            End If
             ' Cleared after use, so each drag takes its value from MouseMove afresh.
             m_SplitterDistance = 0
             SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.NormalMode, False)

@@ -453,9 +453,11 @@ Partial Public Class usrViewGeneric
                         End If
                     End If
 
-                    SplitContainerGrid.Panel1.Controls.Add(usrSubEntityItemEditGallanex)
-                    usrSubEntityItemEditGallanex.Dock = System.Windows.Forms.DockStyle.Fill
-                    usrSubEntityItemEditGallanex.BringToFront()
+                    If usrSubEntityItemEditGallanex IsNot Nothing Then
+                        SplitContainerGrid.Panel1.Controls.Add(usrSubEntityItemEditGallanex)
+                        usrSubEntityItemEditGallanex.Dock = System.Windows.Forms.DockStyle.Fill
+                        usrSubEntityItemEditGallanex.BringToFront()
+                    End If
 
 
                     Cursor.Current = previousCursor
@@ -563,7 +565,9 @@ Partial Public Class usrViewGeneric
             m_Moving = False
             ' The distance gathered in MouseMove is applied only on release, then cleared so
             ' the next drag starts from 0.
-            SplitContainerGrid.SplitterDistance = m_SplitterDistance
+            If m_SplitterDistance > 0 Then
+                SplitContainerGrid.SplitterDistance = m_SplitterDistance
+            End If
             m_SplitterDistance = 0
 
             SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.ViewBoth, False)
