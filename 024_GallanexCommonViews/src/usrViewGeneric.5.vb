@@ -158,7 +158,9 @@ Partial Public Class usrViewGeneric
                                 ProperName = EntityName
                                 ' The alias is preferred, and the column name is used only when no
                                 ' alias exists.
-                                If CDesc.Alias Is Nothing = False Then
+                                If GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                    WhereString = String.Empty
+                                ElseIf CDesc.Alias Is Nothing = False Then
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("CONTACT " & CDesc.Alias, CDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
                                 Else
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("CONTACT " & CDesc.ColumnName, CDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
@@ -179,7 +181,9 @@ Partial Public Class usrViewGeneric
 
                             Case Utilities.GallanexEnumorators.EntityDataMode.ACTSDK
                                 ProperName = EntityName
-                                If CoDesc.Alias Is Nothing = False Then
+                                If GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                    WhereString = String.Empty
+                                ElseIf CoDesc.Alias Is Nothing = False Then
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("COMPANY " & CoDesc.Alias, CoDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
                                 Else
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("COMPANY " & CoDesc.ColumnName, CoDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
@@ -197,7 +201,9 @@ Partial Public Class usrViewGeneric
                             Case Utilities.GallanexEnumorators.EntityDataMode.ACTSDK
                                 ProperName = EntityName
 
-                                If GrDesc.Alias Is Nothing = False Then
+                                If GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                    WhereString = String.Empty
+                                ElseIf GrDesc.Alias Is Nothing = False Then
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("GROUP " & GrDesc.Alias, GrDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
                                 Else
                                     WhereString = "(" & ConvertDataMemberForOLEDB2("GROUP " & GrDesc.ColumnName, GrDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
@@ -216,9 +222,9 @@ Partial Public Class usrViewGeneric
                                 ProperName = EntityName
 
                                 If OpDesc.Alias Is Nothing = False Then
-                                    WhereString = "(" & ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpDesc.Alias, OpDesc, False) & "] BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
+                                    WhereString = "(" & ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpDesc.Alias, OpDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
                                 Else
-                                    WhereString = "(" & ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpDesc.ColumnName, OpDesc, False) & "] BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
+                                    WhereString = "(" & ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpDesc.ColumnName, OpDesc, False) & " BETWEEN '" & DateFromString & "' AND '" & DateToString & "' )"
                                 End If
                         End Select
 

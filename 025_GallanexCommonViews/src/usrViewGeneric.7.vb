@@ -223,9 +223,11 @@ Partial Public Class usrViewGeneric
 
                             EntityViewContactName = Me.EntityName
 
-                            ' The Alias is used when present and ColumnName otherwise. This branch
-                            ' has no "All Dates" check, so a clause is always built.
-                            If finalContactFieldDescriptor.Alias IsNot Nothing Then
+                            ' "All Dates" means no date filter, as for the other tables. Otherwise the
+                            ' Alias is used when present and ColumnName otherwise.
+                            If Me.GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                Result = String.Empty
+                            ElseIf finalContactFieldDescriptor.Alias IsNot Nothing Then
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "CONTACT " & finalContactFieldDescriptor.Alias, finalContactFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
                             Else
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "CONTACT " & finalContactFieldDescriptor.ColumnName, finalContactFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
@@ -254,7 +256,9 @@ Partial Public Class usrViewGeneric
 
                             EntityViewCompanyName = Me.EntityName
 
-                            If finalCompanyFieldDescriptor.Alias IsNot Nothing Then
+                            If Me.GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                Result = String.Empty
+                            ElseIf finalCompanyFieldDescriptor.Alias IsNot Nothing Then
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "COMPANY " & finalCompanyFieldDescriptor.Alias, finalCompanyFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
                             Else
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "COMPANY " & finalCompanyFieldDescriptor.ColumnName, finalCompanyFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
@@ -277,7 +281,9 @@ Partial Public Class usrViewGeneric
 
                             EntityViewGroupName = Me.EntityName
 
-                            If finalGroupFieldDescriptor.Alias IsNot Nothing Then
+                            If Me.GridEX_DateRange.SelectedItems(0).GetRow.DataRow.key.ToString.ToUpper = "All Dates".ToUpper Then
+                                Result = String.Empty
+                            ElseIf finalGroupFieldDescriptor.Alias IsNot Nothing Then
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "GROUP " & finalGroupFieldDescriptor.Alias, finalGroupFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
                             Else
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "GROUP " & finalGroupFieldDescriptor.ColumnName, finalGroupFieldDescriptor, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
