@@ -68,16 +68,23 @@ Partial Public Class UsrViewOpportunityList
                 If PreferencesOLP.GetValue("SeriesSwitch") = "TRUE" Then
                     If Me.NextNumberFormOpen = False Then
                         Me.NextNumberFormOpen = True
-                        Dim ofrm As New frmNextNumber(HostApplication, HostFramework, opp, PreferencesOLP)
-                        ofrm.uibtnSameName.Visible = True
-                        If (ofrm.ShowDialog(HostApplication) = DialogResult.OK) Then
-                            opp.Name = ofrm.SelectedNumber
-                        Else
-                            ' Cancelling the dialog discards the new opportunity, and the view is
-                            ' then refreshed.
-                            opp.Cancel()
-                            Me.HostApplication.RefreshView(HostApplication.CurrentViewName)
-                        End If
+                        Try
+                            Dim ofrm As New frmNextNumber(HostApplication, HostFramework, opp, PreferencesOLP)
+                            ofrm.uibtnSameName.Visible = True
+                            If (ofrm.ShowDialog(HostApplication) = DialogResult.OK) Then
+                                opp.Name = ofrm.SelectedNumber
+                            Else
+                                ' Cancelling the dialog discards the new opportunity, and the view is
+                                ' then refreshed.
+                                opp.Cancel()
+                                Me.HostApplication.RefreshView(HostApplication.CurrentViewName)
+                            End If
+                        Finally
+                            ' The flag is reset only here, once the dialog has closed. A nested call
+                            ' made while the dialog is still open finds it True and skips a second
+                            ' series-number dialog.
+                            Me.NextNumberFormOpen = False
+                        End Try
                     End If
                 Else
                     ' Update runs here only when the series switch is off and a contact was
@@ -87,9 +94,6 @@ Partial Public Class UsrViewOpportunityList
                     End If
                 End If
             End If
-            ' This resets the flag set before the dialog opens. A nested call made while the
-            ' dialog is still open finds it True and skips a second series-number dialog.
-            Me.NextNumberFormOpen = False
         Catch ex As Exception
             LogError.Write(ex, "HostApplication_CurrentOpportunityChanged")
         End Try
@@ -192,34 +196,37 @@ Partial Public Class UsrViewOpportunityList
                                 oProgressBar.Show()
                                 oProgressBar.Refresh()
                             End If
-                            ' DoDelete starts False. If a refused item comes before any successful
-                            ' delete, the loop exits after that item.
+                            ' DoDelete starts False. A refused item is skipped and does not stop
+                            ' the loop.
                             DoDelete = False
-                            For Each mrow As GridEXSelectedItem In Me.usrGridExOpps.GridEX_Opps.SelectedItems
-                                op = GetOpportunityByGuid(HostFramework, mrow.GetRow().DataRow.item("OpportunityID"))
-                                IsOwner = op.IsCallerRecordManager
-                                If HostFramework.Features.IsAllowed(FeatureManager.Opportunities_DeleteMyOpportunities) AndAlso IsOwner = True OrElse
-                                HostFramework.Features.IsAllowed(FeatureManager.Opportunities_DeleteOthersOpportunities) = True AndAlso IsOwner = False Then
-                                    DoDelete = DeleteOpportunityMutable(HostFramework, op)
-                                Else
-                                    MessageBox.Show("You do not have privilages to delete the opportunity named: " & op.Name & ". Please contact you system administrator.", "Delete Opportunity", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                End If
-                                If oProgressBar.Visible Then
-                                    oProgressBar.ProgressBar1.PerformStep()
-                                End If
-                                ' Pumps messages so the progress bar repaints between deletes.
-                                ' Other UI events can also run during the loop.
-                                Application.DoEvents()
-                                ' The loop stops at the first delete that returns False. An
-                                ' earlier success keeps DoDelete True through a refused item, so
-                                ' the result reflects the last delete attempted.
-                                If DoDelete = False Then
-                                    Exit For
-                                End If
-                            Next
-                            ' The form is always created once the user confirms, so it is closed
-                            ' even when it was never shown.
-                            oProgressBar.Close()
+                            Try
+                                For Each mrow As GridEXSelectedItem In Me.usrGridExOpps.GridEX_Opps.SelectedItems
+                                    op = GetOpportunityByGuid(HostFramework, mrow.GetRow().DataRow.item("OpportunityID"))
+                                    IsOwner = op.IsCallerRecordManager
+                                    If HostFramework.Features.IsAllowed(FeatureManager.Opportunities_DeleteMyOpportunities) AndAlso IsOwner = True OrElse
+                                    HostFramework.Features.IsAllowed(FeatureManager.Opportunities_DeleteOthersOpportunities) = True AndAlso IsOwner = False Then
+                                        DoDelete = DeleteOpportunityMutable(HostFramework, op)
+                                        ' The loop stops at the first delete that returns False. An
+                                        ' earlier success keeps DoDelete True through a refused item, so
+                                        ' the result reflects the last delete attempted.
+                                        If DoDelete = False Then
+                                            Exit For
+                                        End If
+                                    Else
+                                        MessageBox.Show("You do not have privilages to delete the opportunity named: " & op.Name & ". Please contact you system administrator.", "Delete Opportunity", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
+                                    If oProgressBar.Visible Then
+                                        oProgressBar.ProgressBar1.PerformStep()
+                                    End If
+                                    ' Pumps messages so the progress bar repaints between deletes.
+                                    ' Other UI events can also run during the loop.
+                                    Application.DoEvents()
+                                Next
+                            Finally
+                                ' The form is always created once the user confirms, so it is closed
+                                ' even when it was never shown.
+                                oProgressBar.Close()
+                            End Try
                             Return DoDelete
                         Else
                             Return False
@@ -246,7 +253,7 @@ Partial Public Class UsrViewOpportunityList
     End Function
 
     ''' <summary>
-    ''' No path assigns the result, so this always returns False.
+    ''' Returns True once the duplicate has been requested, and False after a logged error.
     ''' </summary>
     Friend Function DuplicateOpportunity(ByVal OpportunityGuid As Guid, ByVal mGrid As Janus.Windows.GridEX.GridEX) As Boolean
         Try
@@ -255,6 +262,7 @@ Partial Public Class UsrViewOpportunityList
             Dim Opp As OpportunityList
             Opp = HostFramework.Opportunities.GetOpportunities(New Guid() {OpportunityGuid}, Nothing)
             HostApplication.UIOpportunityManager.DuplicateOpportunity(Opp(0))
+            Return True
 
         Catch ex As Exception
             LogError.Write(ex, "DuplicateOpportunity")
@@ -293,13 +301,13 @@ Partial Public Class UsrViewOpportunityList
             Dim row As GridEXRow
             For Each row In rows
                 If row.RowType = RowType.GroupHeader Then
-                    ' Only the caption is used as the key. Groups with the same caption at
-                    ' different levels or under different parents share one entry, and the last
-                    ' one visited wins.
-                    If state.ContainsKey(row.GroupCaption) Then
-                        state(row.GroupCaption) = row.Expanded
+                    ' The key is the caption path from the top group down, so groups with the
+                    ' same caption under different parents keep separate entries.
+                    Dim key As String = GroupKey(row)
+                    If state.ContainsKey(key) Then
+                        state(key) = row.Expanded
                     Else
-                        state.Add(row.GroupCaption, row.Expanded)
+                        state.Add(key, row.Expanded)
                     End If
                 End If
                 AddGroupStates(level - 1, state, row.GetChildRows)
@@ -310,6 +318,16 @@ Partial Public Class UsrViewOpportunityList
 
     End Sub
 
+    Private Shared Function GroupKey(ByVal row As GridEXRow) As String
+        Dim key As String = row.GroupCaption
+        Dim parentRow As GridEXRow = row.Parent
+        While parentRow IsNot Nothing
+            key = parentRow.GroupCaption & vbNullChar & key
+            parentRow = parentRow.Parent
+        End While
+        Return key
+    End Function
+
     'Used to restore the expanded / collapsed state of groups
     Private Sub SetGroupStates(ByVal level As Integer, ByVal state As Collections.Hashtable, ByVal rows() As GridEXRow)
         Try
@@ -317,10 +335,11 @@ Partial Public Class UsrViewOpportunityList
             Dim row As GridEXRow
             For Each row In rows
                 If row.RowType = RowType.GroupHeader Then
-                    If state.ContainsKey(row.GroupCaption) Then
+                    Dim key As String = GroupKey(row)
+                    If state.ContainsKey(key) Then
                         ' The Hashtable holds the values as Object, so the stored value is
                         ' converted back to Boolean here.
-                        row.Expanded = state(row.GroupCaption)
+                        row.Expanded = state(key)
                     Else
                         ' Groups without a saved entry, such as groups that are new since the
                         ' save, come back collapsed.

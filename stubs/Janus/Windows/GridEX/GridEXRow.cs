@@ -95,6 +95,8 @@ namespace Janus.Windows.GridEX
         public string GroupCaption { get; set; }
         public object GroupValue { get; set; }
         public GridEXRow[] GetChildRows() { return new GridEXRow[0]; }
+        /// <summary>The row this row hangs under (a group row's outer group row); null for a top-level row.</summary>
+        public GridEXRow Parent { get; internal set; }
 
         /// <summary>Starts an edit of the row's data item.</summary>
         public void BeginEdit()
