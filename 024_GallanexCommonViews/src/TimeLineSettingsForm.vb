@@ -325,8 +325,10 @@ Public Class TimeLineSettingsForm
             textBox.Text = font.Size.ToString + " pt. " + font.FontFamily.Name
             ' The preview shows the chosen family and style at the textbox's own size, so a 24 pt
             ' font still fits the box.
+            Dim oldFont As Font = textBox.Font
             Dim newFont As New Font(font.FontFamily, textBox.Font.Size, font.Style)
             textBox.Font = newFont
+            If Not textBox.Parent Is Nothing AndAlso Not oldFont Is textBox.Parent.Font Then oldFont.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "ChangeTextBox")
         End Try

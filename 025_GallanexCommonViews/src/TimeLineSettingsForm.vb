@@ -222,8 +222,10 @@ Public Class TimeLineSettingsForm
     Private Sub ChangeTextBox(ByVal textBox As TextBox, ByVal font As Drawing.Font)
         Try
             textBox.Text = font.Size.ToString & " pt. " & font.FontFamily.Name
+            Dim oldFont As Drawing.Font = textBox.Font
             Dim f As New Drawing.Font(font.FontFamily, textBox.Font.Size, font.Style)
             textBox.Font = f
+            If Not textBox.Parent Is Nothing AndAlso Not oldFont Is textBox.Parent.Font Then oldFont.Dispose()
         Catch ex As Exception
             Utilities.LogError.Write(ex, "ChangeTextBox")
 
