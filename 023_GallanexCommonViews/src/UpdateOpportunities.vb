@@ -482,9 +482,9 @@ Public Class UpdateOpportunities
             For Each stage As Object In Me.cboProcess.SelectedItem
                 Me.cboStage.Items.Add(stage)
             Next
-            ' Clear always leaves the index at -1, so the first stage is always selected. A
-            ' process with no stages makes this line throw.
-            If Me.cboStage.SelectedIndex = -1 Then Me.cboStage.SelectedIndex = 0
+            ' Clear always leaves the index at -1, so the first stage is selected whenever the
+            ' process has one.
+            If Me.cboStage.SelectedIndex = -1 AndAlso Me.cboStage.Items.Count > 0 Then Me.cboStage.SelectedIndex = 0
         Catch ex As Exception
             Throw ex
         End Try

@@ -247,7 +247,7 @@ Public Class UpdateOpportunities
                 cboStage.Items.Add(s)
             Next
             'select first stage
-            If cboStage.SelectedIndex = -1 Then
+            If cboStage.SelectedIndex = -1 AndAlso cboStage.Items.Count > 0 Then
                 cboStage.SelectedIndex = 0
             End If
         Catch ex As Exception

@@ -240,13 +240,13 @@ Public Class UpdateOpportunities
 
     Private Sub cboProcess_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboProcess.SelectedIndexChanged
         Try
-            ' Clearing resets SelectedIndex to -1, so the check below always selects the first
-            ' stage; a process with no stages makes that assignment throw.
+            ' Clearing resets SelectedIndex to -1, so the check below selects the first
+            ' stage whenever the process has one.
             cboStage.Items.Clear()
             For Each s As Object In cboProcess.SelectedItem
                 cboStage.Items.Add(s)
             Next
-            If cboStage.SelectedIndex = -1 Then
+            If cboStage.SelectedIndex = -1 AndAlso cboStage.Items.Count > 0 Then
                 cboStage.SelectedIndex = 0
             End If
         Catch ex As Exception
