@@ -151,8 +151,8 @@ Partial Public Class UsrViewCalendar
             ElseIf sFirstDayOfWeek = "7" Then
                 UsrViewCalendar.calendar1.FirstDayOfWeek = Janus.Windows.Schedule.CalendarDayOfWeek.Saturday
             Else
-                ' Empty or unrecognised values select Saturday.
-                UsrViewCalendar.calendar1.FirstDayOfWeek = Janus.Windows.Schedule.CalendarDayOfWeek.Saturday
+                ' Empty or unrecognised values keep the default first day of the week.
+                UsrViewCalendar.calendar1.FirstDayOfWeek = Janus.Windows.Schedule.CalendarDayOfWeek.Default
 
             End If
 
