@@ -163,7 +163,7 @@ Partial Public Class UsrViewCalendar
             If EntityManagerProject IsNot Nothing Then
                 Dim image As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityManagerProject.ManagedEntity.Name & ".jpg"
                 If IO.File.Exists(image) Then
-                    Using bckImage = New System.IO.FileStream(image, IO.FileMode.Open)
+                    Using bckImage = New System.IO.FileStream(image, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                         Using tmpImage As Drawing.Image = Drawing.Image.FromStream(bckImage)
                             myBitMap = New Bitmap(tmpImage)
                         End Using

@@ -638,7 +638,7 @@ Public Class usrTimeLine
                     Dim fullpath As String
                     fullpath = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & Me.UsrViewCalendar.EntityNameProject & ".jpg"
                     If System.IO.File.Exists(fullpath) Then
-                        Using result As New System.IO.FileStream(fullpath, IO.FileMode.Open)
+                        Using result As New System.IO.FileStream(fullpath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                             Using loaded As Drawing.Image = Drawing.Image.FromStream(result)
                                 srcImage = New Bitmap(loaded)
                             End Using

@@ -101,7 +101,7 @@ Partial Public Class UsrViewCalendar
             If Not Me.EntityManagerProject Is Nothing Then
                 Dim Path As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & Me.EntityManagerProject.ManagedEntity.Name & ".jpg"
                 If File.Exists(Path) Then
-                    Using fs As FileStream = New FileStream(Path, FileMode.Open)
+                    Using fs As FileStream = New FileStream(Path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                         Using img As Image = Image.FromStream(fs)
                             ' Copying into a new Bitmap detaches it from the stream; an image from
                             ' Image.FromStream needs its stream open, and both are disposed when

@@ -663,7 +663,7 @@ Public Class usrTimeLine
                     bm = Images.GetEmbeddedBitmapTransparent("NavBarCustomTable32.bmp")
                     Dim strFile As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\" & "Gallanex" & "\" & "Toolkit" & "\" & Me.UsrViewCalendar.EntityNameProject & ".jpg"
                     If IO.File.Exists(strFile) = True Then
-                        Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
+                        Using fs As New IO.FileStream(strFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                             Using loaded As Image = Bitmap.FromStream(fs)
                                 bm = New Bitmap(loaded)
                             End Using
