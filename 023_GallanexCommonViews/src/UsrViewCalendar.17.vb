@@ -67,6 +67,7 @@ Partial Public Class UsrViewCalendar
                 GridExFunctions.GridExSaveLayouts(PreferencesCVP.PreferenceFolder & PreferencesCVP.xmlFileNameCurrentLayoutSchedule, Me.usrGridExSchedule.GridEXTasks, ApplicationMode)
                 RefreshCalendar()
             End If
+            frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "GridExShowFields")
         End Try
@@ -79,6 +80,7 @@ Partial Public Class UsrViewCalendar
             If Not frm.ShowDialog() = DialogResult.Cancel Then
                 RefreshCalendar()
             End If
+            frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "GridExShowFields")
         End Try
@@ -196,6 +198,7 @@ Partial Public Class UsrViewCalendar
                     frmSubEntityItemEditGallanex = Nothing
                 End If
             End If
+            frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
         End Try

@@ -251,6 +251,7 @@ Partial Public Class UsrViewCalendar
                 RefreshCalendar()
 
             End If
+            frm.Dispose()
         Catch ex As System.Exception
             LogError.Write(ex, "GridExShowFields")
         End Try
@@ -265,6 +266,7 @@ Partial Public Class UsrViewCalendar
                 RefreshCalendar()
 
             End If
+            frm.Dispose()
         Catch ex As System.Exception
             LogError.Write(ex, "GridExShowFields")
         End Try

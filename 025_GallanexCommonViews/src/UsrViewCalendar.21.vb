@@ -173,6 +173,7 @@ Partial Public Class UsrViewCalendar
             frmSelectColumnsTaskList.Text = "Select fields"
             Dim r As DialogResult
             r = frmSelectColumnsTaskList.ShowDialog()
+            frmSelectColumnsTaskList.Dispose()
             If r <> Windows.Forms.DialogResult.Cancel Then
                 ' Any result other than Cancel saves the schedule grid layout to the current
                 ' layout file and then refreshes the calendar.
@@ -196,6 +197,7 @@ Partial Public Class UsrViewCalendar
             frmSelectColumnsTaskList.Text = "Select fields"
             Dim r As DialogResult
             r = frmSelectColumnsTaskList.ShowDialog()
+            frmSelectColumnsTaskList.Dispose()
             If r <> Windows.Forms.DialogResult.Cancel Then
                 ' Unlike the appointment column picker, this one saves no layout. It only
                 ' refreshes.
@@ -370,6 +372,7 @@ Partial Public Class UsrViewCalendar
                     frmSubEntityItemEditGallanex = Nothing
                 End If ' frmSubEntityItemEditGallanex Is Nothing
             End If
+            frmImportContacts.Dispose()
         Catch ex As System.Exception
             LogError.Write(ex, "OpenAbout")
         End Try
