@@ -433,18 +433,19 @@ Partial Public Class UsrViewCalendar
                 ' same position.
                 Timeline.SetFirstDate(Schedule1.Date)
                 ' In timeline mode the schedule mode follows the host's calendar view mode; any
-                ' other host mode leaves it as it is. This branch reads HostApplication without a
-                ' Nothing check, so it needs a host.
-                Select Case HostApplication.UIActivityManager.GetCalendarView().ViewMode
-                    Case Act.UI.CalendarViewMode.Daily
-                        setScheduleMode(ScheduleMode.DayView, True)
-                    Case Act.UI.CalendarViewMode.WorkWeek
-                        setScheduleMode(ScheduleMode.WorkWeek, True)
-                    Case Act.UI.CalendarViewMode.Weekly
-                        setScheduleMode(ScheduleMode.WeekView, True)
-                    Case Act.UI.CalendarViewMode.Monthly
-                        setScheduleMode(ScheduleMode.MonthView, True)
-                End Select
+                ' other host mode, or no host, leaves it as it is.
+                If HostApplication IsNot Nothing Then
+                    Select Case HostApplication.UIActivityManager.GetCalendarView().ViewMode
+                        Case Act.UI.CalendarViewMode.Daily
+                            setScheduleMode(ScheduleMode.DayView, True)
+                        Case Act.UI.CalendarViewMode.WorkWeek
+                            setScheduleMode(ScheduleMode.WorkWeek, True)
+                        Case Act.UI.CalendarViewMode.Weekly
+                            setScheduleMode(ScheduleMode.WeekView, True)
+                        Case Act.UI.CalendarViewMode.Monthly
+                            setScheduleMode(ScheduleMode.MonthView, True)
+                    End Select
+                End If
         End Select
     End Sub
 

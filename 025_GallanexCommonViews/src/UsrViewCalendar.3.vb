@@ -574,16 +574,18 @@ Partial Public Class UsrViewCalendar
             Timeline.SetFirstDate(Schedule1.Date)
             ' The schedule follows the host calendar's day, work week, week or month mode. Any
             ' other host mode leaves it unchanged.
-            Select Case HostApplication.UIActivityManager.GetCalendarView.ViewMode
-               Case CalendarViewMode.DayView
-                  setScheduleMode(ScheduleMode.DayView, True)
-               Case CalendarViewMode.WorkWeek
-                  setScheduleMode(ScheduleMode.WorkWeek, True)
-               Case CalendarViewMode.WeekView
-                  setScheduleMode(ScheduleMode.WeekView, True)
-               Case CalendarViewMode.MonthView
-                  setScheduleMode(ScheduleMode.MonthView, True)
-            End Select
+            If HostApplication IsNot Nothing Then
+               Select Case HostApplication.UIActivityManager.GetCalendarView.ViewMode
+                  Case CalendarViewMode.DayView
+                     setScheduleMode(ScheduleMode.DayView, True)
+                  Case CalendarViewMode.WorkWeek
+                     setScheduleMode(ScheduleMode.WorkWeek, True)
+                  Case CalendarViewMode.WeekView
+                     setScheduleMode(ScheduleMode.WeekView, True)
+                  Case CalendarViewMode.MonthView
+                     setScheduleMode(ScheduleMode.MonthView, True)
+               End Select
+            End If
       End Select
    End Sub
 
