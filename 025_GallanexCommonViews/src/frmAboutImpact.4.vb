@@ -347,9 +347,9 @@ Partial Public Class frmAboutImpact
 				' Any stored run mode not listed here selects index 0.
 				Select Case PreferencesReportRuntime.GetValue("Report.RunMode.v12")
 					Case "InternalRun"
-						cboRunReportMode.SelectedIndex = 0
-					Case "InternalAutoRun"
 						cboRunReportMode.SelectedIndex = 1
+					Case "InternalAutoRun"
+						cboRunReportMode.SelectedIndex = 0
 					Case "ProcessStart"
 						cboRunReportMode.SelectedIndex = 2
 					Case "ProcessStartAdmin"

@@ -121,9 +121,9 @@ Partial Public Class frmAboutImpact
             ' An unknown or missing selection falls back to InternalRun.
             Select Case cboRunReportMode.SelectedIndex
                 Case 0
-                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalRun")
-                Case 1
                     PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalAutoRun")
+                Case 1
+                    PreferencesReportRuntime.SetValue("Report.RunMode.v12", "InternalRun")
                 Case 2
                     PreferencesReportRuntime.SetValue("Report.RunMode.v12", "ProcessStart")
                 Case 3
