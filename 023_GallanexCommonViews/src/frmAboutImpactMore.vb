@@ -125,36 +125,39 @@ Public Class frmAboutImpactMore
         ' Binary mode does not truncate, so the caller deletes any old file first. File number 1
         ' is fixed, so this fails if number 1 is already open elsewhere.
         FileOpen(1, TestUDLFile, OpenMode.Binary, OpenAccess.Write)
-        '1) Write the byte order marker to the UDL file
-        FilePut(1, CType(&HFF, [Byte]), 1)
-        ' In Binary mode the record number is a 1-based byte position, so bytes 1 and 2 get FF FE.
-        ' That is the UTF-16 little-endian byte order mark, matching Encoding.Unicode below;
-        ' without it the .udl text would not read as Unicode.
-        FilePut(1, CType(&HFE, [Byte]), 2)
+        Try
+            '1) Write the byte order marker to the UDL file
+            FilePut(1, CType(&HFF, [Byte]), 1)
+            ' In Binary mode the record number is a 1-based byte position, so bytes 1 and 2 get FF FE.
+            ' That is the UTF-16 little-endian byte order mark, matching Encoding.Unicode below;
+            ' without it the .udl text would not read as Unicode.
+            FilePut(1, CType(&HFE, [Byte]), 2)
 
-        '2) Write the first line of text; everything after this
-        '   line is recognized as an OLE DB connection string.
-        sLine = "[oledb]" & vbCrLf
-        Dim Bytes As Byte() = System.Text.Encoding.Unicode.GetBytes(sLine)
-        ' FilePut without a position writes at the current file position, so each line follows the
-        ' previous one.
-        FilePut(1, Bytes)
+            '2) Write the first line of text; everything after this
+            '   line is recognized as an OLE DB connection string.
+            sLine = "[oledb]" & vbCrLf
+            Dim Bytes As Byte() = System.Text.Encoding.Unicode.GetBytes(sLine)
+            ' FilePut without a position writes at the current file position, so each line follows the
+            ' previous one.
+            FilePut(1, Bytes)
 
-        '3) Write the second line of text; everything after this
-        '   line is recognized as an OLE DB connection string.
-        sLine = "; Everything after this line is an OLE DB initstring" & vbCrLf
-        Bytes = System.Text.Encoding.Unicode.GetBytes(sLine)
-        FilePut(1, Bytes)
+            '3) Write the second line of text; everything after this
+            '   line is recognized as an OLE DB connection string.
+            sLine = "; Everything after this line is an OLE DB initstring" & vbCrLf
+            Bytes = System.Text.Encoding.Unicode.GetBytes(sLine)
+            FilePut(1, Bytes)
 
-        '4) Write a third line of text to the UDL file; note
-        '   that the text is written in UNICODE format. Syntax
-        '   is provider dependent.
-        sLine = ConnectionString
-        ' The connection string is written with no trailing line break.
-        Bytes = System.Text.Encoding.Unicode.GetBytes(ConnectionString)
-        FilePut(1, Bytes)
+            '4) Write a third line of text to the UDL file; note
+            '   that the text is written in UNICODE format. Syntax
+            '   is provider dependent.
+            sLine = ConnectionString
+            ' The connection string is written with no trailing line break.
+            Bytes = System.Text.Encoding.Unicode.GetBytes(ConnectionString)
+            FilePut(1, Bytes)
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
     End Sub
 
     Private Sub uiBtnDataLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnDataLink.Click

@@ -85,7 +85,7 @@ Partial Public Class frmAboutImpactMore
                     ' Assemblies loaded from memory have no file on disk, so the runtime version
                     ' and full name are shown in place of the file version and path.
                     If IO.File.Exists(oAssm.Location) = True Then
-                        _Version = System.Diagnostics.FileVersionInfo.GetVersionInfo(oAssm.Location).FileVersion.ToString()
+                        _Version = System.Diagnostics.FileVersionInfo.GetVersionInfo(oAssm.Location).FileVersion
                         _Location = oAssm.Location
                     Else
                         _Version = oAssm.ImageRuntimeVersion
@@ -130,23 +130,26 @@ Partial Public Class frmAboutImpactMore
     Private Sub CreateUDL(ByVal TestUDLFile As String, ByVal ConnectionString As String)
         ' Create .udl file.
         FileOpen(1, TestUDLFile, OpenMode.Binary, OpenAccess.Write)
-        ' Byte Order Mark (BOM).
-        FilePut(1, CByte(&HFF), 1)
-        FilePut(1, CByte(&HFE), 2)
-        ' Data.
-        Dim ASCIIValues As [Byte]()
-        ' The "[oledb]" section and the comment line come before the init string because the
-        ' data-link format expects that header.
-        Dim UnicodeString As String = "[oledb]" & vbCrLf
-        ASCIIValues = System.Text.Encoding.Unicode.GetBytes(UnicodeString)
-        FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
-        UnicodeString = "; Everything after this line is an OLE DB initstring" & vbCrLf
-        ASCIIValues = System.Text.Encoding.Unicode.GetBytes(UnicodeString)
-        FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
-        UnicodeString = ConnectionString
-        ASCIIValues = System.Text.Encoding.Unicode.GetBytes(ConnectionString)
-        FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
-        FileClose(1)
+        Try
+            ' Byte Order Mark (BOM).
+            FilePut(1, CByte(&HFF), 1)
+            FilePut(1, CByte(&HFE), 2)
+            ' Data.
+            Dim ASCIIValues As [Byte]()
+            ' The "[oledb]" section and the comment line come before the init string because the
+            ' data-link format expects that header.
+            Dim UnicodeString As String = "[oledb]" & vbCrLf
+            ASCIIValues = System.Text.Encoding.Unicode.GetBytes(UnicodeString)
+            FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
+            UnicodeString = "; Everything after this line is an OLE DB initstring" & vbCrLf
+            ASCIIValues = System.Text.Encoding.Unicode.GetBytes(UnicodeString)
+            FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
+            UnicodeString = ConnectionString
+            ASCIIValues = System.Text.Encoding.Unicode.GetBytes(ConnectionString)
+            FilePut(1, ASCIIValues, ArrayIsDynamic:=False, StringIsFixedLength:=False)
+        Finally
+            FileClose(1)
+        End Try
     End Sub
 
     Private Sub uiBtnDataLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnDataLink.Click
