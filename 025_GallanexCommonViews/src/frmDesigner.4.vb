@@ -288,7 +288,7 @@ Partial Public Class frmDesigner
                         Else
                             objCol.ShowInFieldChooser = objCol.Visible
                         End If
-                    ElseIf objCol.DataMember.ToString.ToUpper.StartsWith(fParent & " ") Then
+                    ElseIf objCol.DataMember.ToString.ToUpper.StartsWith(fParent.ToUpper & " ") Then
                         If chkShowParentTableColumns.Checked Then
                             objCol.ShowInFieldChooser = True
                         Else
