@@ -425,11 +425,11 @@ Partial Public Class frmDesignerMobile
 
                     ' A Contains rule with a blank first value is saved as IsEmpty instead, so the
                     ' rule matches empty cells rather than every row.
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                         cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.IsEmpty
                     End If
 
-                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains And cColor.Value1.ToString.Trim = String.Empty Then
+                    If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then
                         MessageBox.Show("Value field cannot be left empty when using 'Contains'. Please enter a value in this field or select 'IsNull' as the comparison.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtValue1Color.Focus()
                         txtValue1Color.BackColor = SystemColors.Info

@@ -122,10 +122,9 @@ Partial Public Class frmDesigner
                 cColor.FormatStyle.Appearance = cmbAppearence.SelectedItem
             End With
 
-            ' And evaluates both sides, so Value1 is read for every operator and must not be
-            ' Nothing here.
+            ' Value1 is read only for Contains, and a missing Value1 counts as empty.
             If cColor.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains _
-                And cColor.Value1.ToString.Trim = String.Empty Then ' checks value1 with Trim so that whitespace alone counts as empty
+                AndAlso (cColor.Value1 Is Nothing OrElse cColor.Value1.ToString.Trim = String.Empty) Then ' checks value1 with Trim so that whitespace alone counts as empty
                 MessageBox.Show("Value field cannot be left empty when using 'Contains'. " + _
                      "Please enter a value in this field " + _
                      "or select 'IsNull' as the comparison.", "Impact Suite", _
@@ -478,7 +477,7 @@ Partial Public Class frmDesigner
                     textvis = True
                     pnlColorCondition.Enabled = True
                 Case 3 'TEXT IS ENTERED
-                    numbervis = True
+                    textvis = True
                     pnlColorCondition.Enabled = True
 
             End Select
