@@ -391,7 +391,7 @@ Partial Public Class frmDesignerCal
                 ' clone of an already built screen font.
                 PrintDayFont = CType(DayFont.Clone, Font)
                 PrintWeekFont = CType(WeekFont.Clone, Font)
-                PrintMonthFont = CType(WeekFont.Clone, Font)
+                PrintMonthFont = CType(MonthFont.Clone, Font)
                 PrintDateHeadingFont = CType(DayFont.Clone, Font)
                 PrintHeaderFont = CType(DayFont.Clone, Font)
                 PrintFooterFont = CType(DayFont.Clone, Font)
