@@ -174,6 +174,7 @@ Public Class usrAboutReportRuntime
     Private Sub lnkLoadedAssemblies_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkLoadedAssemblies.LinkClicked
         Dim A = New Gallanex.Common.Views.frmAboutImpactMore(HostApplication, HostFramework, Nothing, Nothing)
         A.ShowDialog()
+        A.Dispose()
     End Sub
 
     Private Sub uiBtnAdminPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdminPanel.Click
