@@ -560,7 +560,7 @@ Public Class usrGridEXActivities
           Dim tmpID As Act.Framework.Activities.ActivityList = Activities.GetActivityListByGuid(HostFramework, sender.getrow(sender.row).datarow.item("ACTIVITY ActivityId"), Act.Framework.Activities.FirstInstanceRestriction.Yes)
           If tmpID.Count = 0 Then
             Dim ShowContactForm As Boolean = False
-            If sender.getrow(sender.row).datarow.item("ACTIVITY Priority") IsNot Nothing Then
+            If sender.getrow(sender.row).datarow.item("ACTIVITY Priority") IsNot Nothing AndAlso sender.getrow(sender.row).datarow.item("ACTIVITY Priority") IsNot DBNull.Value Then
               If sender.getrow(sender.row).datarow.item("ACTIVITY Priority").indexOf("Event") <> -1 Then
                 ShowContactForm = True
               End If

@@ -434,7 +434,7 @@ Public Class usrGridEXActivities
                 ' Priority text contains "Event".
                 If c.Count = 0 Then
                     Dim exists As Boolean = False
-                    If sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is Nothing Then
+                    If sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is Nothing OrElse sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is DBNull.Value Then
 
                     Else
                         If sender.GetRow(sender.row).datarow.item("ACTIVITY Priority").indexof("Event") <> -1 Then

@@ -441,7 +441,7 @@ Partial Public Class usrGridEXActivities
                 ' jumps to a contact. Any other row shows the not-found message.
                 If activityList.Count = 0 Then
                     Dim active As Boolean = False
-                    If Not sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is Nothing Then
+                    If Not sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is Nothing AndAlso Not sender.GetRow(sender.row).datarow.item("ACTIVITY Priority") Is DBNull.Value Then
                         If sender.GetRow(sender.row).datarow.item("ACTIVITY Priority").indexof("Event") <> -1 Then
                             active = True
                         End If
