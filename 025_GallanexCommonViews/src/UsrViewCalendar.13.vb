@@ -311,6 +311,10 @@ Partial Public Class UsrViewCalendar
 
     Sub BindColorsSchedule()
         Try
+            'Clear the lists
+            Me.Schedule1.FormatConditions.Clear()
+            Me.ScheduleDayView.FormatConditions.Clear()
+
             Me.Schedule1.SetDateBackColor(Date.Today, System.Drawing.Color.LightYellow)
             ' Today is always tinted light yellow in both views, before any rule is applied.
             Me.ScheduleDayView.SetDateBackColor(Date.Today, System.Drawing.Color.LightYellow)

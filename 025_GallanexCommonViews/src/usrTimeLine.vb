@@ -688,6 +688,8 @@ Public Class usrTimeLine
         Dim rule As myGridEXFormatCondition
         Dim ColorOperator As Janus.Windows.Schedule.ConditionOperator
         Try
+            ' The rules are bound afresh each time, so disabled ones do not carry over.
+            timeLine1.FormatConditions.Clear()
             ' Rules refer to fields by DataMember, so nothing can be bound before the fields
             ' exist.
             If timeLine1.Fields.Count = 0 Then Return
@@ -741,8 +743,6 @@ Public Class usrTimeLine
                         TLFC.FormatStyle.BackgroundGradientMode = Janus.Windows.TimeLine.BackgroundGradientMode.Horizontal
                         ' A gradient from a colour to itself paints a flat fill.
                         TLFC.FormatStyle.BackColorGradient = TLFC.FormatStyle.BackColor
-                        ' Conditions are appended and existing ones are never cleared here, so
-                        ' calling BindColors twice adds each rule twice.
                         timeLine1.FormatConditions.Add(TLFC)
                     End If
                 Catch ex As Exception
