@@ -84,6 +84,7 @@ Partial Public Class UsrViewTaskList
             Else
                 GridEXDateRange.Row = frm.GridEX_DateRange.Row
             End If
+            frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "mnuSelectMultiple_click")
         End Try

@@ -88,6 +88,7 @@ Partial Public Class UsrViewTaskList
             Else
                 GridEXDateRange.Row = oSelectMultiple.GridEX_DateRange.Row
             End If
+            oSelectMultiple.Dispose()
         Catch ex As Exception
             LogError.Write(ex, System.Reflection.MethodInfo.GetCurrentMethod().Name)
         End Try

@@ -112,6 +112,7 @@ Partial Public Class UsrViewTaskList
             Else
                 GridEXDateRange.Row = FormSelector.GridEX_DateRange.Row
             End If
+            FormSelector.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "mnuSelectMultiple_click")
