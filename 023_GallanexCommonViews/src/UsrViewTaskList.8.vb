@@ -94,6 +94,7 @@ Partial Public Class UsrViewTaskList
                 ' assigning the new row does so.
                 GridEXDateRange.Row = oFrm.GridEX_DateRange.Row
             End If
+            oFrm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "UiBtnMoreOptions_Click")
         End Try

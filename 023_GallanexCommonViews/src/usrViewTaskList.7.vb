@@ -399,6 +399,7 @@ Partial Public Class UsrViewTaskList
             If dlgOpen.ShowDialog(Me) = DialogResult.OK Then
                 System.Diagnostics.Process.Start(dlgOpen.FileName)
             End If
+            dlgOpen.Dispose()
         End If
     End Sub
 

@@ -384,6 +384,7 @@ Partial Public Class UsrViewTaskList
                     Process.Start(.FileName)
                 End If
             End With
+            openFileDialog1.Dispose()
         End If
     End Sub
 

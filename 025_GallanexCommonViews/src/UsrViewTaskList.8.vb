@@ -384,6 +384,7 @@ Partial Public Class UsrViewTaskList
             If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 System.Diagnostics.Process.Start(dlg.FileName)
             End If
+            dlg.Dispose()
         End If
 
     End Sub
@@ -412,6 +413,7 @@ Partial Public Class UsrViewTaskList
             Else
                 GridEXDateRange.Row = frmselectMultiples.GridEX_DateRange.Row
             End If
+            frmselectMultiples.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "UiBtnMoreOptions_Click")
