@@ -473,11 +473,10 @@ Partial Public Class UsrViewCalendar
 
             Dim columnToLookup As Act.Framework.Lookups.CriteriaColumn = HostFramework.Lookups.GetCriteriaColumn(cFieldDescrip.TableName, cFieldDescrip.ColumnName, True)
 
-            ' The range is exclusive at the start and inclusive at the end, so a date exactly
-            ' equal to VisibleStartDate is not found. The dates are passed as text in the current
-            ' culture's format.
+            ' The range is inclusive at both ends, so a date exactly equal to VisibleStartDate is
+            ' found. The dates are passed as text in the current culture's format.
             Dim criteriaSet As Act.Framework.Lookups.Criteria() = New Act.Framework.Lookups.Criteria(1) _
-            {New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.StartGroup, 1, 0, columnToLookup, Act.Framework.Lookups.OperatorEnum.GreaterThan, BOMonth.ToString), _
+            {New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.StartGroup, 1, 0, columnToLookup, Act.Framework.Lookups.OperatorEnum.GreaterThanOrEqualTo, BOMonth.ToString), _
             New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.EndGroup, 0, 1, columnToLookup, Act.Framework.Lookups.OperatorEnum.LessThanOrEqualTo, EOMonth.ToString)}
 
             Dim lContactLookup As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(criteriaSet, True, True)
