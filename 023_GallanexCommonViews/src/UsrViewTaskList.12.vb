@@ -564,12 +564,12 @@ Partial Public Class UsrViewTaskList
         oDSTasksTypes.Tables(0).AcceptChanges()
         If oDSTasksTypes.Tables("Rules").Rows.Count <> 0 Then
             oDSTasksTypes.WriteXml(TableName, XmlWriteMode.WriteSchema)
-        End If
-        oDSTasksTypes.Tables("Rules").Rows.Clear()
+            oDSTasksTypes.Tables("Rules").Rows.Clear()
 
-        ' Re-reading keeps the table equal to the file. With no rows and no file this throws and
-        ' the error goes to the caller.
-        oDSTasksTypes.ReadXml(TableName)
+            ' Re-reading keeps the table equal to the file just written. With no rows nothing is
+            ' written or read, so the table stays empty.
+            oDSTasksTypes.ReadXml(TableName)
+        End If
 
     End Sub
 

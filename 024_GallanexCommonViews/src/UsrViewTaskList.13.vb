@@ -150,17 +150,17 @@ Partial Public Class UsrViewTaskList
     If Me.oDSTasksTypes.Tables("Rules").Rows.Count <> 0 Then
       ' The file is written only when at least one row survives the merge.
       Me.oDSTasksTypes.WriteXml(TableName, XmlWriteMode.WriteSchema)
+
+      '-----------------------------------------
+      '  REMOVE TEMP ROWS FROM MEMORY
+      '-----------------------------------------
+      Me.oDSTasksTypes.Tables("Rules").Rows.Clear()
+
+      '-----------------------------------------
+      '  LOAD XML FROM FILE TO GRID
+      '-----------------------------------------
+      Me.oDSTasksTypes.ReadXml(TableName)
     End If
-
-    '-----------------------------------------
-    '  REMOVE TEMP ROWS FROM MEMORY
-    '-----------------------------------------
-    Me.oDSTasksTypes.Tables("Rules").Rows.Clear()
-
-    '-----------------------------------------
-    '  LOAD XML FROM FILE TO GRID
-    '-----------------------------------------
-    Me.oDSTasksTypes.ReadXml(TableName)
 
 
   End Sub

@@ -519,10 +519,12 @@ Partial Public Class UsrViewTaskList
         oDSTasksTypes.Tables(0).AcceptChanges()
 
         'ACT records are up to date, now save the ListTable to the file...
-        If oDSTasksTypes.Tables("Rules").Rows.Count <> 0 Then oDSTasksTypes.WriteXml(TableName, System.Data.XmlWriteMode.WriteSchema)
+        If oDSTasksTypes.Tables("Rules").Rows.Count <> 0 Then
+            oDSTasksTypes.WriteXml(TableName, System.Data.XmlWriteMode.WriteSchema)
 
-        oDSTasksTypes.Tables("Rules").Rows.Clear()
-        oDSTasksTypes.ReadXml(TableName)
+            oDSTasksTypes.Tables("Rules").Rows.Clear()
+            oDSTasksTypes.ReadXml(TableName)
+        End If
 
     End Sub
 
