@@ -65,10 +65,10 @@ Partial Public Class UsrViewCalendar
                     If MessageBox.Show("Project tracking is not enabled in this database. Please enable project tracking before creating documents" & vbCr & vbCr & vbCr & "Enabled project tracking now?", "I-Calendar", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
                         ' Preferences are written only if the extended tables report as
-                        ' installed. The switch key has no database prefix, while the table
-                        ' and field keys are stored per current database.
+                        ' installed. The switch, table and field keys are stored per current
+                        ' database.
                         If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, Me.Preferences, Me.AvailViewsDataTable, True, True) Then
-                            Me.Preferences.SetValue(".ActivityTracking.Switch", "TRUE")
+                            Me.Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch", "TRUE")
                             Me.Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable", "PROJECTS")
                             Me.Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.ProjectName.Field", "Project Name")
                             ' The views table is reloaded after the keys change so it reflects

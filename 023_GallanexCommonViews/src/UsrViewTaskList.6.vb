@@ -148,7 +148,7 @@ Partial Public Class UsrViewTaskList
             Dim contactGuid As Integer = Nothing
             ' *************************************** Start of Activity Sync
             If AryActivities.Count <> 0 Then
-                Dim fSetting As Boolean = IIf(Preferences.GetValue(".ActivityTracking.Switch") = "TRUE", True, False)
+                Dim fSetting As Boolean = IIf(Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch") = "TRUE", True, False)
                 Dim bUseExtended As Boolean = IIf(PreferencesTLP.GetValue("ExtendedFields.Switch") = "TRUE", True, False)
 
                 ' A visible column whose DataMember contains the extended entity name turns

@@ -66,11 +66,10 @@ Partial Public Class UsrViewCalendar
                 If CustomSubEntity.GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY) Is Nothing Then
                     If MessageBox.Show("Project tracking is not enabled in this database. Please enable project tracking before creating documents" & vbCr & vbCr & vbCr & "Enabled project tracking now?", "Impact - Calendar View Plus", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                         ' Preferences are written only when the extended custom tables report as
-                        ' installed. The switch key has no database prefix, while the table and
-                        ' field keys are prefixed with the current database name.
+                        ' installed. Each key is prefixed with the current database name.
                         If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, Preferences, AvailViewsDataTable, True, True) Then
                             'preference setting activity tracking
-                            Preferences.SetValue(".ActivityTracking.Switch", "TRUE")
+                            Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch", "TRUE")
                             'preference setting activity tracking custom table
                             Preferences.SetValue(HostFramework.CurrentDatabase & ".ActivityTracking.CustomTable", "PROJECTS")
                             'preference setting activity tracking field

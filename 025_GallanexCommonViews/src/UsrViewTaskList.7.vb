@@ -174,7 +174,7 @@ Partial Public Class UsrViewTaskList
 
             If Not AryActivities.Count = 0 Then
 
-                bTrackProjects1 = CBool(IIf(Preferences.GetValue(".ActivityTracking.Switch") = "TRUE", True, False))
+                bTrackProjects1 = CBool(IIf(Preferences.GetValue(HostFramework.CurrentDatabase & ".ActivityTracking.Switch") = "TRUE", True, False))
 
 
                 Dim bTrackExtendedFields1 As Boolean = CBool(IIf(PreferencesTLP.GetValue("ExtendedFields.Switch") = "TRUE", True, False))
