@@ -386,6 +386,8 @@ Partial Public Class UsrViewCalendar
                     For i As Integer = condition.Conditions.Count - 1 To 0 Step -1
                         If condition.Conditions(i).Key IsNot Nothing Then condition.RemoveCondition(condition.Conditions(i))
                     Next
+                    ' A rule at the root goes too, so a disabled rule does not stay in force.
+                    If condition.Key IsNot Nothing Then condition = Nothing
                 End If
             End If
             Dim lRuleExists As Boolean = False
@@ -417,10 +419,10 @@ Partial Public Class UsrViewCalendar
                 ScheduleView = Janus.Windows.Schedule.ScheduleView.One_Week Then
                 For Each appoint In Schedule1.Appointments
                     If CType(appoint.GetValue("ACTIVITY IsBanner"), Boolean) Then
+                        MyBannerFilter = New ScheduleFilterCondition(Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                         If condition IsNot Nothing Then
                             condition.AddCondition(Janus.Windows.Schedule.LogicalOperator.And, MyBannerFilter)
                         Else
-                            MyBannerFilter = New ScheduleFilterCondition(Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                             condition = MyBannerFilter
                         End If
                         Exit For
@@ -444,6 +446,9 @@ Partial Public Class UsrViewCalendar
                     condition2.AddCondition(subCondition.LogicalOperator, subCondition)
                 Next
                 Schedule1.FilterCondition = condition2
+            Else
+                ' No filter of the user's, no rule and no banner: the schedule's filter is cleared.
+                Schedule1.FilterCondition = Nothing
             End If
             Exit Sub
         Catch ex As Exception

@@ -268,6 +268,8 @@ Partial Public Class UsrViewCalendar
                     For i As Integer = FilterCondition.Conditions.Count - 1 To 0 Step -1
                         If Not FilterCondition.Conditions(i).Key Is Nothing Then FilterCondition.RemoveCondition(FilterCondition.Conditions(i))
                     Next
+                    ' A rule at the root goes too, so a disabled rule does not stay in force.
+                    If Not FilterCondition.Key Is Nothing Then FilterCondition = Nothing
                 End If
             End If
 
@@ -296,10 +298,10 @@ Partial Public Class UsrViewCalendar
             If ScheduleView = ScheduleView.Week Or ScheduleView = ScheduleView.Month Then
                 For Each app As ScheduleAppointment In Schedule1.Appointments
                     If app.GetValue("ACTIVITY IsBanner") = True Then
+                        MyBannerFilter = New ScheduleFilterCondition(Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                         If Not FilterCondition Is Nothing Then
-                            FilterCondition.AddCondition(Janus.Windows.Schedule.LogicalOperator.Or, MyBannerFilter)
+                            FilterCondition.AddCondition(Janus.Windows.Schedule.LogicalOperator.And, MyBannerFilter)
                         Else
-                            MyBannerFilter = New ScheduleFilterCondition(Schedule1.Fields("ACTIVITY isBanner"), Janus.Windows.Schedule.ConditionOperator.Equal, False)
                             FilterCondition = MyBannerFilter
                         End If
                         Exit For
@@ -307,9 +309,10 @@ Partial Public Class UsrViewCalendar
                 Next
             End If
 
-            ' A new condition is assigned, built from the root's properties. Its field is
-            ' looked up again in Schedule1.Fields by DataMember. When there are no rules and
-            ' no banners, the schedule's current filter is left as it is.
+            ' A new condition is assigned, built from the root's properties and its child
+            ' conditions. Its field is looked up again in Schedule1.Fields by DataMember. When
+            ' there is no filter of the user's, no rule and no banner, the schedule's filter is
+            ' cleared.
             If Not FilterCondition Is Nothing Then
                 Dim f As New ScheduleFilterCondition
                 f.ConditionOperator = FilterCondition.ConditionOperator
@@ -326,6 +329,8 @@ Partial Public Class UsrViewCalendar
                 Next
 
                 Schedule1.FilterCondition = f
+            Else
+                Schedule1.FilterCondition = Nothing
             End If
 
         Catch ex As Exception
