@@ -223,18 +223,7 @@ Public Class frmAboutActivityOptions
     Private Sub GridEXActivityTypesProjects_CellValueChanged(sender As System.Object, e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEXActivityTypesProjects.CellValueChanged
         Try
             If e.Column.ActAsSelector = True Then
-                Dim blChecked As Boolean = False
-                blChecked = Me.GridEXActivityTypesProjects.GetRow.IsChecked
-                Dim strKey As String = Me.GridEXActivityTypesProjects.GetRow.DataRow.Key
-                ' Every rule row whose Column2 equals the grid row's key is updated, so duplicate
-                ' keys all follow the checkbox. Rows with a null Column2 are skipped.
-                For Each drRule As DataRow In Me.odsTypesProjects.Tables("Rules").Rows
-                    If drRule.Item("Column2") IsNot DBNull.Value Then
-                        If CStr(drRule.Item("Column2")) = strKey Then
-                            drRule.Item("isEnabled") = blChecked
-                        End If
-                    End If
-                Next
+                SetProjectTypeEnabled()
             End If
             ' The file is written on every cell change, including changes outside the selector
             ' column. WriteSchema keeps column types for the next load.
@@ -250,9 +239,31 @@ Public Class frmAboutActivityOptions
                 Exit Sub
             End If
             Me.GridEXActivityTypesProjects.GetRow.IsChecked = Not Me.GridEXActivityTypesProjects.GetRow.IsChecked
+            ' The check set in code raises no CellValueChanged, so the change is kept and written here.
+            SetProjectTypeEnabled()
+            Me.odsTypesProjects.WriteXml(Me.Preferences.xmlFileNameCalendarTypesProjects, XmlWriteMode.WriteSchema)
         Catch ex As Exception
             LogError.Write(ex, "GridEXActivityTypesProjects_DoubleClick")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the current project type row's check into its bound Enabled, from which LoadingRow restores the check,
+    ''' and into the rule rows with its key.
+    ''' </summary>
+    Private Sub SetProjectTypeEnabled()
+        Dim blChecked As Boolean = Me.GridEXActivityTypesProjects.GetRow.IsChecked
+        CType(Me.GridEXActivityTypesProjects.GetRow.DataRow, GridExFunctions.myGridEXFormatCondition).Enabled = blChecked
+        Dim strKey As String = Me.GridEXActivityTypesProjects.GetRow.DataRow.Key
+        ' Every rule row whose Column2 equals the grid row's key is updated, so duplicate
+        ' keys all follow the checkbox. Rows with a null Column2 are skipped.
+        For Each drRule As DataRow In Me.odsTypesProjects.Tables("Rules").Rows
+            If drRule.Item("Column2") IsNot DBNull.Value Then
+                If CStr(drRule.Item("Column2")) = strKey Then
+                    drRule.Item("isEnabled") = blChecked
+                End If
+            End If
+        Next
     End Sub
 
 

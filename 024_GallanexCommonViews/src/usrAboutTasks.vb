@@ -297,6 +297,8 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
       If e.Column.ActAsSelector Then
         Dim lChecked As Boolean = False
         lChecked = GridEXActivityTypesProjects.GetRow.IsChecked
+        ' LoadingRow restores the check from the bound item's Enabled, so that follows the check too.
+        CType(GridEXActivityTypesProjects.GetRow.DataRow, GridExFunctions.myGridEXFormatCondition).Enabled = lChecked
         ' The row key is the Column2 value that GridExBase was given as its key column, so it is
         ' matched against Column2 of the Rules table.
         Dim sSelectGUID As String = GridEXActivityTypesProjects.GetRow.DataRow.Key
@@ -324,6 +326,8 @@ Private Sub GridEXActivityTypesProjects_LoadingRow(ByVal sender As System.Object
       If e.Column.ActAsSelector Then
         Dim lChecked As Boolean = False
         lChecked = GridEXActivityTypesEdit.GetRow.IsChecked
+        ' LoadingRow restores the check from the bound item's Enabled, so that follows the check too.
+        CType(GridEXActivityTypesEdit.GetRow.DataRow, GridExFunctions.myGridEXFormatCondition).Enabled = lChecked
         Dim sSelectGUID As String = GridEXActivityTypesEdit.GetRow.DataRow.Key
 
         ' Every Rules row with that key is updated and null keys are skipped. The change stays in

@@ -234,9 +234,9 @@ Partial Public Class frmAboutImpact
             dlg.ColorEdit1.Color = SystemColors.Info
             ' The colour box defaults to SystemColors.Info when the stored value is DBNull or
             ' cannot be converted.
-            If Me.GridEXModules.GetValue(Me.GridEXModules.RootTable.Columns("ViewColor")) Is DBNull.Value = False Then
+            If Me.GridEXCustomTables.GetValue(Me.GridEXCustomTables.RootTable.Columns("ViewColor")) Is DBNull.Value = False Then
                 Try
-                    dlg.ColorEdit1.Color = Color.FromArgb(CInt(Me.GridEXModules.GetValue(Me.GridEXModules.RootTable.Columns("ViewColor"))))
+                    dlg.ColorEdit1.Color = Color.FromArgb(CInt(Me.GridEXCustomTables.GetValue(Me.GridEXCustomTables.RootTable.Columns("ViewColor"))))
                 Catch ex As Exception
                     LogError.Write(ex, "ViewColor")
                 End Try
@@ -252,7 +252,7 @@ Partial Public Class frmAboutImpact
                 Me.GridEXCustomTables.SetValue(Me.GridEXCustomTables.RootTable.Columns("CompanyDetails"), dlg.chkCompany.Checked)
                 Me.GridEXCustomTables.SetValue(Me.GridEXCustomTables.RootTable.Columns("GroupDetails"), dlg.chkGroup.Checked)
                 Me.GridEXCustomTables.SetValue(Me.GridEXCustomTables.RootTable.Columns("OppDetails"), dlg.chkOpportunity.Checked)
-                Me.GridEXModules.SetValue(Me.GridEXModules.RootTable.Columns("ViewColor"), dlg.ColorEdit1.Color.ToArgb)
+                Me.GridEXCustomTables.SetValue(Me.GridEXCustomTables.RootTable.Columns("ViewColor"), dlg.ColorEdit1.Color.ToArgb)
 
 
                 ' Write the display name back only when the user changed it.
@@ -276,7 +276,9 @@ Partial Public Class frmAboutImpact
                         ' The stream is closed when the Using block ends. Any failure to read
                         ' the file is ignored, and the default bitmap stays in place.
                         Using fs = New System.IO.FileStream(path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                            Me.GridEXCustomTables.GetRow.Cells("img").Image = Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Image.FromStream(fs), System.Drawing.Bitmap))
+                            Using full = CType(System.Drawing.Image.FromStream(fs), System.Drawing.Bitmap)
+                                Me.GridEXCustomTables.GetRow.Cells("img").Image = Images.ConvertBitmap32toBitmap16(full)
+                            End Using
                         End Using
                     End If
                 Catch ex As Exception
@@ -423,22 +425,7 @@ Partial Public Class frmAboutImpact
     Private Sub GridEXActivityTypesProjects_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs)
         Try
             If e.Column.ActAsSelector Then
-                Dim Disabled As Boolean = False
-                ' Disabled holds the row's new checked state and is written to isEnabled as it
-                ' is.
-                Disabled = Me.GridEXActivityTypesProjects.GetRow.IsChecked
-
-                Dim ActivityTypeKey As String = Me.GridEXActivityTypesProjects.GetRow.DataRow.Key
-
-                For Each Drow As DataRow In Me.odsTypesProjects.Tables("Rules").Rows
-                    ' AndAlso skips the comparison on DBNull, because comparing DBNull with a
-                    ' String would throw. Every Rules row whose Column2 matches the key is
-                    ' updated, not only the first.
-                    If Drow("Column2") IsNot DBNull.Value AndAlso Drow("Column2") = ActivityTypeKey Then
-                        Drow("isEnabled") = Disabled
-                    End If
-                Next
-
+                SetActivityTypeEnabled(Me.GridEXActivityTypesProjects, Me.odsTypesProjects, Me.GridEXActivityTypesProjects.GetRow.IsChecked)
             End If
 
         Catch ex As Exception
@@ -448,7 +435,7 @@ Partial Public Class frmAboutImpact
     Private Sub GridEXActivityTypesEdit_CellValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.ColumnActionEventArgs) Handles GridEXActivityTypesEdit.CellValueChanged
         Try
             If e.Column.ActAsSelector Then
-                SetActivityTypeEditEnabled(Me.GridEXActivityTypesEdit.GetRow.IsChecked)
+                SetActivityTypeEnabled(Me.GridEXActivityTypesEdit, Me.odsTypesEditForms, Me.GridEXActivityTypesEdit.GetRow.IsChecked)
             End If
 
         Catch ex As Exception
@@ -460,26 +447,26 @@ Partial Public Class frmAboutImpact
         Try
             'Switch Disabled setting
             Me.GridEXActivityTypesEdit.GetRow.IsChecked = Not Me.GridEXActivityTypesEdit.GetRow.IsChecked
-            SetActivityTypeEditEnabled(Me.GridEXActivityTypesEdit.GetRow.IsChecked)
+            SetActivityTypeEnabled(Me.GridEXActivityTypesEdit, Me.odsTypesEditForms, Me.GridEXActivityTypesEdit.GetRow.IsChecked)
 
         Catch ex As Exception
             LogError.Write(ex, "GridEXActivityTypesEdit_DoubleClick")
         End Try
     End Sub
     ''' <summary>
-    ''' Writes the current row's check state into the bound object and into the matching Rules
-    ''' rows. Callers handle errors, e.g. when there is no current row.
+    ''' Writes the check state of the grid's current row into the bound object and into the matching
+    ''' Rules rows of Types. Callers handle errors, e.g. when there is no current row.
     ''' </summary>
-    Private Sub SetActivityTypeEditEnabled(ByVal Value As Boolean)
+    Private Sub SetActivityTypeEnabled(ByVal Grid As Janus.Windows.GridEX.GridEX, ByVal Types As DataSet, ByVal Value As Boolean)
         ' Keep the bound object's Enabled in step with the check box, because LoadingRow
         ' restores IsChecked from it each time the row is loaded. Without this, a redraw would
         ' undo the change.
-        CType(Me.GridEXActivityTypesEdit.GetRow.DataRow, myGridEXFormatCondition).Enabled = Value
+        CType(Grid.GetRow.DataRow, myGridEXFormatCondition).Enabled = Value
 
         'mirror value in table used to define code to enable disable strings
-        Dim ActivityTypeKey As String = Me.GridEXActivityTypesEdit.GetRow.DataRow.Key
+        Dim ActivityTypeKey As String = Grid.GetRow.DataRow.Key
 
-        For Each Drow As DataRow In Me.odsTypesEditForms.Tables("Rules").Rows
+        For Each Drow As DataRow In Types.Tables("Rules").Rows
             ' AndAlso skips the comparison on DBNull, because comparing DBNull with a
             ' String would throw. Every Rules row whose Column2 matches the key is
             ' updated, not only the first.
@@ -502,6 +489,7 @@ Partial Public Class frmAboutImpact
 
                 ' When the grid is enabled, a double-click flips the current row's check box.
                 Me.GridEXActivityTypesProjects.GetRow.IsChecked = Not Me.GridEXActivityTypesProjects.GetRow.IsChecked
+                SetActivityTypeEnabled(Me.GridEXActivityTypesProjects, Me.odsTypesProjects, Me.GridEXActivityTypesProjects.GetRow.IsChecked)
 
             End If
 

@@ -55,7 +55,7 @@ Partial Public Class frmAboutImpact
             ' is only logged. The check set in code raises no CellValueChanged, so Enabled and
             ' isEnabled are written here as the DoubleClick handler writes them.
             GridEXActivityTypesEdit.GetRow.IsChecked = True
-            SetActivityTypeEditEnabled(True)
+            SetActivityTypeEnabled(Me.GridEXActivityTypesEdit, Me.odsTypesEditForms, True)
         Catch ex As Exception
             LogError.Write(ex, "uiBtnActivityUseEnhanced_Click")
         End Try
