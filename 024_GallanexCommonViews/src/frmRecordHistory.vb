@@ -137,8 +137,8 @@ Partial Public Class frmRecordHistory
             Me.cboRegarding.SelectedText = ""
             Me.cboRegarding.Text = ""
 
-            ' Elapsed time counts from dialog load even when the timer is not auto-run, because
-            ' the OK Company handler adds Now minus StartTime to TotalTimeSpan.
+            ' An auto-run timer counts from dialog load: while the timer runs, both OK handlers
+            ' add Now minus StartTime to TotalTimeSpan.
             StartTime = System.DateTime.Now
 
             'Set Timer Mode
@@ -390,7 +390,7 @@ Partial Public Class frmRecordHistory
                 Dim oc As New Guid
                 ' The company variant passes the contacts, no groups, and the current company
                 ' list.
-                NewHistory = HostFramework.Histories.CreateHistory(cContactList, CType(Nothing, Act.Framework.Groups.GroupList), cCompanyList, oc, Me.cboResults.SelectedItem, False, System.DateTime.Now, System.DateTime.Now, sRegarding, sDetails, attachment)
+                NewHistory = HostFramework.Histories.CreateHistory(cContactList, CType(Nothing, Act.Framework.Groups.GroupList), cCompanyList, oc, Me.cboResults.SelectedItem, False, System.DateTime.Now.Subtract(Me.TotalTimeSpan), System.DateTime.Now, sRegarding, sDetails, attachment)
 
                 NewHistory.Update()
 
@@ -509,7 +509,9 @@ Partial Public Class frmRecordHistory
     End Sub
 
     Private Sub uiBtnOKCompany_Click(sender As System.Object, e As System.EventArgs) Handles uiBtnOKCompany.Click
-        Me.TotalTimeSpan = TotalTimeSpan.Add(System.DateTime.Now.Subtract(StartTime))
+        If Me.Timer1.Enabled Then
+            Me.TotalTimeSpan = TotalTimeSpan.Add(System.DateTime.Now.Subtract(StartTime))
+        End If
 
         If AddHistoryToCompany() = True Then
             Call Me.Close()
