@@ -408,22 +408,22 @@ Partial Public Class frmAboutImpact
                             Exit Sub
                         End If
 
-                        If CustomTableName.ToUpper.Contains("Opportunity") Then
+                        If CustomTableName.ToUpper.Contains("OPPORTUNITY") Then
                             MessageBox.Show("Invalid table name. Please remove 'Opportunity' from the custom table name.", "Installation Wizard", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
 
-                        If CustomTableName.ToUpper.Contains("Activity") Then
+                        If CustomTableName.ToUpper.Contains("ACTIVITY") Then
                             MessageBox.Show("Invalid table name. Please remove 'Activity' from the custom table name.", "Installation Wizard", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
 
-                        If CustomTableName.ToUpper.Contains("Note") Then
+                        If CustomTableName.ToUpper.Contains("NOTE") Then
                             MessageBox.Show("Invalid table name. Please remove 'Note' from the custom table name.", "Installation Wizard", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
 
-                        If CustomTableName.ToUpper.Contains("History") Then
+                        If CustomTableName.ToUpper.Contains("HISTORY") Then
                             MessageBox.Show("Invalid table name. Please remove 'History' from the custom table name.", "Installation Wizard", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
