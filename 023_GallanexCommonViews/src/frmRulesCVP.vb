@@ -255,7 +255,7 @@ Public Class frmRulesCVP
         Try
             ' Returns True when there is no current rule or nothing has changed, so callers move
             ' on. It returns False when a value fails validation, and also when an exception is
-            ' logged, because the function then ends without a Return.
+            ' logged; the Catch then tells the user the rule could not be saved.
             If Not cColor Is Nothing Then
                 ' Save If needed.
                 If IsDirty Then
@@ -366,6 +366,8 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End Try
 
     End Function

@@ -392,6 +392,8 @@ Partial Public Class frmColorRulesGeneric
             Return True
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End Try
     End Function
 

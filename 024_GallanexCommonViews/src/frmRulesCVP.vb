@@ -287,8 +287,8 @@ Public Class frmRulesCVP
 
     ''' <summary>
     ''' Returns True when there is nothing to save or the save went through, and False when a
-    ''' value fails validation. An exception is logged and the function falls through to its
-    ''' default of False. Callers only move on, add or remove when this returns True.
+    ''' value fails validation. An exception is logged and shown, and False is returned.
+    ''' Callers only move on, add or remove when this returns True.
     ''' </summary>
     Private Function SaveColorRule(ByVal cColor As GridExFunctions.myGridEXFormatCondition) As Boolean
         Dim objValue1 As Object
@@ -391,6 +391,8 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End Try
 
     End Function
@@ -898,8 +900,9 @@ Public Class frmRulesCVP
                     ' will be removed.
                     Dim myMessage As String = "Remove the color rule named: '" + jsgConditions.GetRow.DataRow.key + "' ?"
                     If MessageBox.Show(myMessage, "Impact - Opportunity Plus", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                        jsgConditions.Delete()
                         jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.True
+                        jsgConditions.Delete()
+                        jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                         ' Cleared before the rewrite because the removed rule has nothing left
                         ' to save.
                         IsDirty = False

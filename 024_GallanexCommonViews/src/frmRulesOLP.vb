@@ -244,7 +244,7 @@ Public Class frmRulesOLP
     ''' <summary>
     ''' Returns True when there is nothing to save: the rule is Nothing or IsDirty is False. Returns
     ''' False when a typed value fails to convert, after putting focus back on that field, or when
-    ''' the rules file can't be written.
+    ''' the save fails (e.g. the rules file can't be written), after showing a message.
     ''' Callers treat False as "stay on the current rule".
     ''' </summary>
     Private Function SaveColorRule(ByVal cColor As myGridEXFormatCondition) As Boolean
@@ -343,6 +343,8 @@ Public Class frmRulesOLP
             Return True
         Catch ex As Exception
             LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved.", "Impact - Opportunity Plus", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End Try
     End Function
     Private Sub SaveColorRuleTable()
@@ -801,14 +803,14 @@ Public Class frmRulesOLP
         Dim DialogQuestion As String
         Try
             If Me.SaveColorRule(_CurrentColorRule) Then
-                ' AllowDelete is turned back on only when the user confirms. After No, it stays
-                ' False.
+                ' Deleting is allowed only for the confirmed removal below.
                 jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                 If Not jsgConditions.GetRow Is Nothing Then
                     DialogQuestion = "Remove the color rule named: '" + jsgConditions.GetRow.DataRow.key + "' ?"
                     If MessageBox.Show(DialogQuestion, "Impact - Opportunity Plus", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                        jsgConditions.Delete()
                         jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.True
+                        jsgConditions.Delete()
+                        jsgConditions.AllowDelete = Janus.Windows.GridEX.InheritableBoolean.False
                         ' IsDirty is cleared before the table is rewritten, so the deleted rule's
                         ' pending edits are not saved on the next selection change.
                         IsDirty = False
@@ -839,7 +841,6 @@ Public Class frmRulesOLP
                 ' LoadColorRule only succeed if both refer to the same column objects.
                 NewRule.Column = m_Grid.RootTable.Columns("OPPORTUNITY Name")
                 NewRule.Key = "Untitled"
-                cmbFields.SelectedValue = NewRule.Column
                 AryConditions.Add(NewRule)
 
                 ' An ArrayList raises no change notifications, so the grid must refetch to show
@@ -847,6 +848,7 @@ Public Class frmRulesOLP
                 ' the new rule.
                 jsgConditions.Refetch()
                 jsgConditions.Row = jsgConditions.RecordCount - 1
+                cmbFields.SelectedValue = NewRule.Column
 
                 jsgConditions.Focus()
                 txtName.Focus()

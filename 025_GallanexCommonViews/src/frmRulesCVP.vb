@@ -271,9 +271,9 @@ Public Class frmRulesCVP
                 cColor.Key = txtName.Text
                 cColor.Column = cmbFields.SelectedValue
 
-                ' A missing column selection makes this cast throw. The catch below logs it and
-                ' the function returns its default False, so callers treat it as a failed save and
-                ' stay on the current rule.
+                ' A missing column selection makes this cast throw. The catch below logs it, tells
+                ' the user and returns False, so callers treat it as a failed save and stay on the
+                ' current rule.
                 If CType(cmbFields.SelectedValue, GridEXColumn).Type.Name.ToUpper = "BOOLEAN" Then
                     cColor.FilterType = "BOOLEAN"
 
@@ -376,6 +376,8 @@ Public Class frmRulesCVP
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SaveColorRule")
+            MessageBox.Show("The rule could not be saved.", "Gallanex.UI.Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         End Try
     End Function
 
