@@ -294,6 +294,7 @@ Partial Public Class frmAboutImpact
 
         Catch ex As Exception
             LogError.Write(ex, "GeocodeUpdateLocal_Contact")
+        Finally
             If oProgressBarDual IsNot Nothing Then
                 oProgressBarDual.Close()
                 oProgressBarDual = Nothing
@@ -471,6 +472,11 @@ Partial Public Class frmAboutImpact
 
         Catch ex As Exception
             LogError.Write(ex, "btnGeocodeUpdateALL_Click")
+        Finally
+            If oProgressBarDual IsNot Nothing Then
+                oProgressBarDual.Close()
+                oProgressBarDual = Nothing
+            End If
         End Try
 
     End Sub

@@ -34,7 +34,7 @@ Partial Public Class frmAboutImpact
                     If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                         strPwd = frm.getPassword
                     End If
-                    SubEntityNames = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, strPwd)
+                    SubEntityNames = CustomSubEntity.GetFilesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, strPwd, "PNG", True)
 
                 Catch ex As Exception
                     ' The password errors are told apart by their exact message text, so changing
@@ -410,7 +410,7 @@ Partial Public Class frmAboutImpact
                             Application.DoEvents()
                             Dim CurrentCount As Integer = 0
                             Dim TotalCount As Integer = 0
-                            Dim strISO As String = cboGeocodeInstall.SelectedItem.ToString.ToUpper.Substring(0, 2)
+                            Dim strISO As String = oRegion.ToString.ToUpper.Substring(0, 2)
                             Dim strNoPostCode As New ArrayList
 
                             For Each oContact As Act.Framework.Contacts.Contact In oContactList
@@ -485,6 +485,7 @@ Partial Public Class frmAboutImpact
 
         Catch ex As Exception
             LogError.Write(ex, "btnUpdategeoCodes")
+        Finally
             If oProgressBarDual IsNot Nothing Then
                 oProgressBarDual.Close()
                 oProgressBarDual = Nothing
