@@ -50,6 +50,7 @@ Partial Public Class UsrViewCalendar
 
 	Private Sub AddHandlersToolbar()
 		RemoveHandlersToolbar()
+		AddHandler uicalendarToolbar.Resize, AddressOf uicalendarToolbar_Resize
 	End Sub
 	Private Sub RemoveHandlersToolbar()
 		RemoveHandler uicalendarToolbar.Resize, AddressOf uicalendarToolbar_Resize
