@@ -85,8 +85,11 @@ Partial Public Class UsrViewCalendar
                         ' Keep AddHostAppplicationHandlers after the call so the view listens
                         ' again.
                         RemoveHostAppplicationHandlers()
-                        CustomSubEntityRelations.OpenParent(HostFramework, EntityManagerProject, Schedule.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode)
-                        AddHostAppplicationHandlers()
+                        Try
+                            CustomSubEntityRelations.OpenParent(HostFramework, EntityManagerProject, Schedule.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode)
+                        Finally
+                            AddHostAppplicationHandlers()
+                        End Try
                     End If
                 End If
             Case Me.mnuOpenStatus.Key

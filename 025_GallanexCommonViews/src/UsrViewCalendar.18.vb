@@ -74,23 +74,26 @@ Partial Public Class UsrViewCalendar
                        TypeOf ScheduleView.SelectedAppointments(0).Tag Is CustomSubEntityGallanex Then
                     Else
                         Me.RemoveHostAppplicationHandlers()
+                        Try
 
-                        Dim LocalFileName As String
-                        ' Builds workgroup path + "\Gallanex\Toolkit\" + entity name + "\" + form
-                        ' file name. For example, "C:\WG", "Project" and "Cal.xml" give
-                        ' "C:\WG\Gallanex\Toolkit\Project\Cal.xml".
-                        LocalFileName = String.Concat(String.Concat(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\", EntityManagerProject.ManagedEntity.Name), "\") + ProjectViewsRow("CalendarDataEntryForm")
-                        ' If the layout file is missing, the user is sent to the projects settings
-                        ' tab and the command ends without opening the parent.
-                        If Not System.IO.File.Exists(LocalFileName) Then
-                            MessageBox.Show("Layout file not found." + vbCr + vbCr + ProjectViewsRow("CalendarDataEntryForm") + vbCr + vbCr + "please select your layout file on the next form.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            OpenAbout("TabProjects")
-                            Exit Select
-                        End If
+                            Dim LocalFileName As String
+                            ' Builds workgroup path + "\Gallanex\Toolkit\" + entity name + "\" + form
+                            ' file name. For example, "C:\WG", "Project" and "Cal.xml" give
+                            ' "C:\WG\Gallanex\Toolkit\Project\Cal.xml".
+                            LocalFileName = String.Concat(String.Concat(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\", EntityManagerProject.ManagedEntity.Name), "\") + ProjectViewsRow("CalendarDataEntryForm")
+                            ' If the layout file is missing, the user is sent to the projects settings
+                            ' tab and the command ends without opening the parent.
+                            If Not System.IO.File.Exists(LocalFileName) Then
+                                MessageBox.Show("Layout file not found." + vbCr + vbCr + ProjectViewsRow("CalendarDataEntryForm") + vbCr + vbCr + "please select your layout file on the next form.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                OpenAbout("TabProjects")
+                                Exit Select
+                            End If
 
-                        CustomSubEntityRelations.OpenParent(HostApplication, HostFramework, EntityManagerProject, EntityManagerRelation, ScheduleView.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode, LocalFileName)
+                            CustomSubEntityRelations.OpenParent(HostApplication, HostFramework, EntityManagerProject, EntityManagerRelation, ScheduleView.SelectedAppointments(0).Tag, EntityViewMode, EntityTabMode, LocalFileName)
 
-                        Me.AddHostAppplicationHandlers()
+                        Finally
+                            Me.AddHostAppplicationHandlers()
+                        End Try
                     End If
                 End If
 
