@@ -255,7 +255,7 @@ Partial Public Class UsrViewCalendar
     End Sub
     ''' <summary>
     ''' Turns every row of the chosen selector off, in the same write, rebind, refresh order as
-    ''' SelectAll. Filter rows are not among the branches, so their tag changes nothing here.
+    ''' SelectAll.
     ''' </summary>
     Private Sub SelectNone(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
         Try
@@ -299,6 +299,13 @@ Partial Public Class UsrViewCalendar
                 odsAvailUsers.WriteXml(Me.PreferencesCVP.xmlFileNameCalendarAvailUsers, XmlWriteMode.WriteSchema)
 
                 BindAvailUsersCalendar()
+                RefreshCalendar()
+            ElseIf Tag = "GridEX_Filters".ToUpper Then
+                For Each Row As DataRow In Me.oDSCalendarFilters.Tables("Rules").Rows
+                    Row("isEnabled") = "FALSE"
+                Next
+                oDSCalendarFilters.WriteXml(Me.PreferencesCVP.xmlFileNameCalendarFilters, XmlWriteMode.WriteSchema)
+                BindFiltersCalendar()
                 RefreshCalendar()
 
             End If
