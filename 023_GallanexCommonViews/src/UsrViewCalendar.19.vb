@@ -378,6 +378,7 @@ Partial Public Class UsrViewCalendar
 
             Finally
                 ShowSuperToolTip = True
+                Cursor.Current = Cursors.Default
             End Try
 
 

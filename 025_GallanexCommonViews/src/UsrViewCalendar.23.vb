@@ -415,6 +415,7 @@ Partial Public Class UsrViewCalendar
                     End If
                 Finally
                     Me.ShowSuperToolTip = True
+                    Cursor.Current = Cursors.Default
                 End Try
 
             End If
