@@ -484,6 +484,7 @@ Partial Public Class frmDesignerCal
             ' The dialog is modal, so the reload below runs only after it is closed.
             Dim vFrm As New Gallanex.Common.Views.frmResourceSets(HostApplication, HostFramework, PreferencesCVP)
             vFrm.ShowDialog()
+            vFrm.Dispose()
             ' The dialog may have changed the resource sets or the switch itself, so the resources
             ' are reloaded from the matching source once it closes.
             If (PreferencesCVP.GetValue("ResourceSet.Switch") = "TRUE") Then

@@ -518,6 +518,7 @@ Partial Public Class frmDesignerCal
         Try
             Dim frmResourceSet As New Gallanex.Common.Views.frmResourceSets(Me.HostApplication, Me.HostFramework, Me.PreferencesCVP)
             frmResourceSet.ShowDialog()
+            frmResourceSet.Dispose()
 
             'Below will call the resources
             If PreferencesCVP.GetValue("ResourceSet.Switch") = "TRUE" Then
