@@ -302,6 +302,7 @@ Partial Public Class frmDesignerCal
 
 
                     End Select
+                    dlgCalOptions.Dispose()
 
 
                 End If

@@ -436,6 +436,7 @@ Partial Public Class frmDesignerCal
                     Select Case oImpactCal.ShowDialog
                         Case System.Windows.Forms.DialogResult.Yes
                     End Select
+                    oImpactCal.Dispose()
                 End If
             Next
 
