@@ -249,8 +249,8 @@ Public Class frmRulesTLP
     Private Sub SaveFilterConditions()
         Try
             ' Pending editor values are pulled into the active rule first. Without this, the
-            ' last edits would not reach the file.
-            GetConditionValues()
+            ' last edits would not reach the file. A value that fails to convert stops the save.
+            If Not GetConditionValues() Then Exit Sub
             OnActiveConditionChanged()
             ' oDataSetRule must have at least one table, and it must contain every column
             ' named below.
@@ -489,16 +489,17 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
                 'Font Options
-                ' FormatStyle.Font must be set. Otherwise the outer Catch logs the error,
-                ' and the filter type, day count and Save state below are not refreshed.
-                Dim fontStyleToShow As FontStyle = FontStyle.Regular
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
-                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
-                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
-                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
-                lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
-                ' Produces text such as "8.25 pt. Tahoma".
-                lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
+                ' A rule without a font, such as one just added, keeps the shown font.
+                If mActiveCondition.FormatStyle.Font IsNot Nothing Then
+                    Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                    If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                    If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                    If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                    If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
+                    ' Produces text such as "8.25 pt. Tahoma".
+                    lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
+                End If
 
                 ' Any type other than DATE, including BOOLEAN and empty, selects the value
                 ' radio. Either change runs ConditionOptions.
@@ -569,9 +570,9 @@ Public Class frmRulesTLP
                             ' any text.
                             Dim value1 As Object = Convert.ChangeType(txtValue1.Text.Trim(), fields.Type)
 
-                            ' This tests the operator already stored on the rule, not the one
-                            ' now picked in cmbCondition, which is only copied in below.
-                            If mActiveCondition.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains Then
+                            ' This tests the operator now picked in cmbCondition, which is copied
+                            ' into the rule below.
+                            If CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator) = Janus.Windows.GridEX.ConditionOperator.Contains Then
                                 ' An empty value with Contains stores the placeholder text as
                                 ' Value1, and the method still returns True.
                                 If value1.ToString = String.Empty Then

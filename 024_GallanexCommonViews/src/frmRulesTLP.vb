@@ -209,8 +209,8 @@ Public Class frmRulesTLP
     Private Sub SaveFilterConditions()
         Try
             ' Pending control edits are pulled into the active rule first. Otherwise they would be
-            ' missing from the rows written below.
-            GetConditionValues()
+            ' missing from the rows written below. A value that fails to convert stops the save.
+            If Not GetConditionValues() Then Exit Sub
             OnActiveConditionChanged()
             ' Only the first table of the data set is used. TableNameRule is the path the XML file
             ' is written to.
@@ -426,7 +426,7 @@ Public Class frmRulesTLP
                 ' For boolean rules Value2 holds the combo text written by GetConditionValues.
                 ' When it is Nothing or empty, "Is TRUE" is shown.
                 Dim value As Object = mActiveCondition.Value2
-                If value <> Nothing AndAlso value <> String.Empty Then
+                If value IsNot Nothing AndAlso value.ToString() <> String.Empty Then
                     cmbConditionBoolean.SelectedItem = mActiveCondition.Value2
                 Else
                     cmbConditionBoolean.SelectedItem = "Is TRUE"
@@ -443,14 +443,16 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
                 ' The preview label shows every style the rule sets, e.g. bold and italic together.
-                Dim fontStyleToShow As FontStyle = FontStyle.Regular
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
-                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
-                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
-                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
-                Me.lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
+                If mActiveCondition.FormatStyle.Font IsNot Nothing Then
+                    Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                    If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                    If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                    If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                    If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                    Me.lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
 
-                Me.lblRowsFont.Text = Me.mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & Me.mActiveCondition.FormatStyle.Font.Name
+                    Me.lblRowsFont.Text = Me.mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & Me.mActiveCondition.FormatStyle.Font.Name
+                End If
 
                 Dim FilterType As String = mActiveCondition.FilterType
 
@@ -516,7 +518,7 @@ Public Class frmRulesTLP
                             ' as invalid.
                             convertedValue1 = [Convert].ChangeType(txtValue1.Text.Trim(), selectedField.Type)
 
-                            If mActiveCondition.ConditionOperator = ConditionOperator.Contains Then
+                            If CType(cmbCondition.SelectedItem, ConditionOperator) = ConditionOperator.Contains Then
 
                                 If convertedValue1.ToString = String.Empty Then
                                     MessageBox.Show("You must enter a value for this rule condition.                           ", "Impact - Task List Plus", MessageBoxButtons.OK, MessageBoxIcon.Error)

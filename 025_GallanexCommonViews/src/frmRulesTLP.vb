@@ -227,8 +227,8 @@ Public Class frmRulesTLP
     Private Sub SaveFilterConditions()
         Try
             ' Flushes the active condition's controls, then reloads them, which also disables
-            ' Save.
-            GetConditionValues()
+            ' Save. A value that fails to convert stops the save.
+            If Not GetConditionValues() Then Exit Sub
             OnActiveConditionChanged()
             Dim row As DataRow
 
@@ -457,14 +457,16 @@ Public Class frmRulesTLP
                 SetColorToLabel(lblBkgColor2, mActiveCondition.FormatStyle.BackColorGradient)
 
                 ' The preview shows every style the rule sets, e.g. bold and italic together.
-                Dim fontStyleToShow As FontStyle = FontStyle.Regular
-                If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
-                If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
-                If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
-                If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
-                lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
-                ' For example, "8.25 pt. Tahoma".
-                lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
+                If mActiveCondition.FormatStyle.Font IsNot Nothing Then
+                    Dim fontStyleToShow As FontStyle = FontStyle.Regular
+                    If mActiveCondition.FormatStyle.FontBold = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Bold
+                    If mActiveCondition.FormatStyle.FontItalic = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Italic
+                    If mActiveCondition.FormatStyle.FontStrikeout = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Strikeout
+                    If mActiveCondition.FormatStyle.FontUnderline = Janus.Windows.GridEX.TriState.True Then fontStyleToShow = fontStyleToShow Or FontStyle.Underline
+                    lblRowsFont.Font = New Font(mActiveCondition.FormatStyle.Font.Name, mActiveCondition.FormatStyle.Font.Size, fontStyleToShow)
+                    ' For example, "8.25 pt. Tahoma".
+                    lblRowsFont.Text = mActiveCondition.FormatStyle.Font.Size.ToString & " pt. " & mActiveCondition.FormatStyle.Font.Name
+                End If
 
                 ' Only "DATE" selects the date option. Every other filter type, "BOOLEAN"
                 ' included, selects Value(s).
@@ -542,9 +544,9 @@ Public Class frmRulesTLP
                             ' "abc" throws and returns False. Fields copied before this point stay
                             ' updated; later ones do not.
                             o = Convert.ChangeType(txtValue1.Text.Trim(), CellField.Type)
-                            ' This tests the operator still stored on the condition. The one
-                            ' picked in cmbCondition is only copied in further down.
-                            If mActiveCondition.ConditionOperator = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso o.ToString = String.Empty Then
+                            ' This tests the operator picked in cmbCondition, which is copied into
+                            ' the condition further down.
+                            If CType(cmbCondition.SelectedItem, Janus.Windows.GridEX.ConditionOperator) = Janus.Windows.GridEX.ConditionOperator.Contains AndAlso o.ToString = String.Empty Then
                                 MessageBox.Show("You must enter a value for this rule condition.                           ", "Impact - Task List Plus", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 ' An empty Contains value is replaced by this placeholder text,
                                 ' which is stored as Value1. It does not return False, so the rest
