@@ -184,7 +184,7 @@ Public Class frmSelectContacts
 
 
                 Case EntityType.Contacts
-                    Dim DisplayGridList = True
+                    Dim DisplayGridList = False
                     If DisplayGridList Then
                         ' The embedded view is hosted in Panel1, below the available grid.
                         Dim usrView As New usrViewGeneric(Me.HostApplication, Me.HostFramework, EntityViewMode.Select, EntityTabMode.None, HostApplicationType.ACT, ACTData.ACTTableName.TBL_CONTACT, "Contact", Me.Preferences, True, String.Empty, String.Empty, String.Empty)
@@ -207,7 +207,7 @@ Public Class frmSelectContacts
                         End Try
 
                         Me.GridEX_Avaliable.DataSource = Me._Contacts
-                        If Not Me.SelectedUsers Is Nothing Then
+                        If Not Me.SelectedContacts Is Nothing Then
                             Me._Contacts.TaggedItems.Add(Me.SelectedContacts)      'Add the selected contacts to the group
                         End If
                         Me.GridEX_Avaliable.RetrieveStructure()

@@ -160,9 +160,9 @@ Public Class frmSelectContacts : Inherits FormGallanex
                     GridEX_Avaliable.RetrieveStructure()
                     GridEX_Avaliable.Refetch()
                 Case EntityType.Contacts
-                    ' Contacts are shown through a usrViewGeneric placed in Panel1, below the
-                    ' available grid.
-                    If 1 = 1 Then
+                    ' The contacts are loaded into the available grid, which the add and remove
+                    ' buttons read; the usrViewGeneric in Panel1 is not used.
+                    If 1 = 0 Then
                         Dim UI As New usrViewGeneric(HostApplication, HostFramework, Nothing, GallanexEnumorators.EntityViewMode.View, GallanexEnumorators.EntityTabMode.Minimal, -1, ACTTableName.None, "Contact", Preferences, True, String.Empty, String.Empty, String.Empty, HostApplicationType)
                         Panel1.Controls.Add(UI)
                     Else
@@ -182,7 +182,7 @@ Public Class frmSelectContacts : Inherits FormGallanex
                         End Try
 
                         GridEX_Avaliable.DataSource = _Contacts
-                        If Not SelectedUsers Is Nothing Then _Contacts.TaggedItems.Add(SelectedContacts)
+                        If Not SelectedContacts Is Nothing Then _Contacts.TaggedItems.Add(SelectedContacts)
                         GridEX_Avaliable.RetrieveStructure()
                     End If
             End Select
