@@ -99,7 +99,7 @@ Partial Public Class usrViewGeneric
         Catch ex As PermissionDeniedException
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
-
+            LogError.Write(ex, "GridExRowMoveDown")
         End Try
 
 

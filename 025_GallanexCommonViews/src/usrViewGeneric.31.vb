@@ -418,7 +418,8 @@ Partial Public Class usrViewGeneric
       End If
     Catch ex As Act.Framework.PermissionDeniedException
       MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
-    Catch
+    Catch ex As Exception
+      LogError.Write(ex, "GridExRowMoveDown")
     End Try
   End Sub
 
