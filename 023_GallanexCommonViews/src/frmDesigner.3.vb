@@ -369,13 +369,13 @@ Partial Public Class frmDesigner
 
     Private Sub cboScrollBars_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
         Me.GridEx.ScrollBars = CInt(cboScrollBars.SelectedItem)
-        ' Values 0 and 1 turn column auto-resize on. Values 2, 3 and 4 turn it off and widen the
+        ' Values 0 and 2 turn column auto-resize on. Values 1, 3 and 4 turn it off and widen the
         ' columns. Any other value leaves ColumnAutoResize as it was.
         Select Case Me.GridEx.ScrollBars
 
             Case CType(1, ScrollBars)
 
-                SetAutoSize(True)
+                SetAutoSize(False)
 
             Case CType(4, ScrollBars)
 
@@ -391,7 +391,7 @@ Partial Public Class frmDesigner
 
             Case CType(2, ScrollBars)
 
-                SetAutoSize(False)
+                SetAutoSize(True)
 
         End Select
 

@@ -324,7 +324,7 @@ Partial Public Class frmDesigner
         ' cboAutoSize.
         Select Case Me.GridEx.ScrollBars
             Case Janus.Windows.GridEX.ScrollBars.Horizontal
-                SetAutoSize(True)
+                SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.Automatic
                 SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.Both
@@ -332,7 +332,7 @@ Partial Public Class frmDesigner
             Case Janus.Windows.GridEX.ScrollBars.None
                 SetAutoSize(True)
             Case Janus.Windows.GridEX.ScrollBars.Vertical
-                SetAutoSize(False)
+                SetAutoSize(True)
         End Select
     End Sub
 
