@@ -526,7 +526,7 @@ Partial Public Class UsrViewTaskList
                         If Not oProgressBar Is Nothing Then _
                             If oProgressBar.Visible Then oProgressBar.ProgressBar1.PerformStep()
 
-                        Dim myActivity As Activity = Nothing
+                        Dim myActivity As Activity = row.GetRow.DataRow.Item("ACTActivity")
                         If Not myActivity Is Nothing Then
                             If cb.SelectedIndex = 0 Then
                             Else
@@ -626,7 +626,7 @@ Partial Public Class UsrViewTaskList
                         If Not oProgressBar Is Nothing Then _
                             If oProgressBar.Visible Then oProgressBar.ProgressBar1.PerformStep()
 
-                        Dim myActivity As Activity = Nothing
+                        Dim myActivity As Activity = row.GetRow.DataRow.Item("ACTActivity")
 
                         If Not myActivity Is Nothing Then
                             'Replace

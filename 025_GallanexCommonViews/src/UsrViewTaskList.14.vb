@@ -485,7 +485,7 @@ Partial Public Class UsrViewTaskList
                             End If
                         End If
 
-                        Dim currentActivity As Act.Framework.Activities.Activity = Nothing
+                        Dim currentActivity As Act.Framework.Activities.Activity = TryCast(CType(selectedItem.GetRow.DataRow, System.Data.DataRowView)("ACTActivity"), Act.Framework.Activities.Activity)
 
 
                         If Not currentActivity Is Nothing Then
@@ -575,7 +575,7 @@ Partial Public Class UsrViewTaskList
                             End If
                         End If
 
-                        Dim currentActivity As Act.Framework.Activities.Activity = Nothing
+                        Dim currentActivity As Act.Framework.Activities.Activity = TryCast(CType(selectedItem.GetRow.DataRow, System.Data.DataRowView)("ACTActivity"), Act.Framework.Activities.Activity)
 
                         If Not currentActivity Is Nothing Then
                             If cb.SelectedIndex = 0 Then
