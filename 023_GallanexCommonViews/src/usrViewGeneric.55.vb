@@ -282,6 +282,7 @@ Partial Public Class usrViewGeneric
             RemoveHostAppplicationHandlers()
             Dim frm As New frmActivitesMultiple(HostApplication, HostFramework)
             frm.ShowDialog()
+            frm.Dispose()
             AddHostAppplicationHandlers()
             RefreshList()
         Catch ex As Exception
