@@ -234,7 +234,7 @@ Partial Public Class usrViewGeneric
                             OrElse item.Operator = OperatorEnum.EqualTo Then
                             ' TODAY is matched case-insensitively and handed to GetSQLDate.
                             ' Any other value must parse as a date.
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName + " " + GetSQLDate("1") + ")"
                                 Case Else
@@ -249,7 +249,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf item.Operator = OperatorEnum.NotContains Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & columnName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
 
@@ -265,7 +265,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.NotEqualTo Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName & _
                                         "  < '" & _
@@ -287,7 +287,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.GreaterThan Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = columnName & " > '" & Now.Date.ToString("yyyy/MM/dd") & "'"
 
@@ -300,7 +300,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.OnOrAfter Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName & " >= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
 
@@ -313,7 +313,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.GreaterThanOrEqualTo Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = columnName & " >= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
 
@@ -326,7 +326,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.OnOrBefore Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
 
@@ -339,7 +339,7 @@ Partial Public Class usrViewGeneric
 
                             End Select
                         ElseIf item.Operator = OperatorEnum.LessThan Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = columnName & "< '" & Now.Date.ToString("yyyy/MM/dd") & "'"
 
@@ -348,7 +348,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf item.Operator = OperatorEnum.LessThanOrEqualTo Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = columnName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
@@ -379,7 +379,7 @@ Partial Public Class usrViewGeneric
                             temp = " DATEPART(YEAR, " & columnName & ") =" & CStr(CInt(item.Value))
 
                         ElseIf item.Operator = OperatorEnum.NotWithinRange Then
-                            Select Case (item.Value.ToString().ToUpper)
+                            Select Case (col.ToUpper)
                                 Case "TODAY"
                                     temp = "(" + columnName & _
                                         "  < '" & _

@@ -225,7 +225,7 @@ Partial Public Class usrViewGeneric
                         If c.Operator = CType(1, OperatorEnum) Or c.Operator = CType(2, OperatorEnum) Or c.Operator = CType(0, OperatorEnum) Or c.Operator = CType(3, OperatorEnum) Then
                             ' TODAY is matched in any letter case. For these four operators,
                             ' GetSQLDate("1") supplies everything after the column name.
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = "(" & colName & " " & GetSQLDate("1") & ")"
                                 Case Else
@@ -236,7 +236,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(14, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = "(" & colName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & colName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
 
@@ -247,7 +247,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(4, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     ' With TODAY, the whole current day is excluded, using the
                                     ' client clock. Other values are compared for inequality as
@@ -269,7 +269,7 @@ Partial Public Class usrViewGeneric
 
                         ElseIf c.Operator = CType(5, OperatorEnum) Then
 
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = colName & " > '" & Now.Date.ToString("yyyy/MM/dd") & "'"
 
@@ -284,7 +284,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(10, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = "(" & colName & " >= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
                                 Case Else
@@ -296,7 +296,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(6, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = colName & " >= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
@@ -307,7 +307,7 @@ Partial Public Class usrViewGeneric
                                     End If
                             End Select
                         ElseIf c.Operator = CType(11, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = "(" & colName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
                                 Case Else
@@ -320,7 +320,7 @@ Partial Public Class usrViewGeneric
 
                         ElseIf c.Operator = CType(7, OperatorEnum) Then
 
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = colName & "< '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
@@ -328,7 +328,7 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf c.Operator = CType(8, OperatorEnum) Then
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = colName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
                                 Case Else
@@ -361,7 +361,7 @@ Partial Public Class usrViewGeneric
 
                         ElseIf c.Operator = CType(15, OperatorEnum) Then
 
-                            Select Case c.Value.ToString.ToUpper
+                            Select Case s1.ToUpper
                                 Case "TODAY"
                                     sCurrentCritText = "(" & colName & "  < '" & Now.Date.ToString("yyyy/MM/dd") & "' OR " & colName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "') "
                                 Case Else

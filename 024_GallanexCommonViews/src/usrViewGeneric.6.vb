@@ -34,8 +34,9 @@ Partial Public Class usrViewGeneric
 
     ''' <summary>
     ''' Builds one filter expression from the saved criteria, in list order. An empty string means
-    ''' no filter. It is returned when any criterion has a blank value or when any step throws, so
-    ''' one bad criterion drops the whole filter rather than just that criterion.
+    ''' no filter. It is returned when any criterion other than a null test has a blank value or
+    ''' when any step throws, so one bad criterion drops the whole filter rather than just that
+    ''' criterion.
     ''' </summary>
     Private Function ConvertACTCriteriatoSQLWhereString(ByVal criteria() As Criteria) As String
         Dim sWhere As String = String.Empty
@@ -46,9 +47,9 @@ Partial Public Class usrViewGeneric
                 Dim sValue2 As String = ""
                 sCriteria = String.Empty
 
-                ' Values are trimmed here, but the date branches below read crit.Value directly.
-                ' There, a value with spaces around it still reaches the TODAY test and
-                ' DateTime.Parse unchanged.
+                ' Values are trimmed here. The date branches below use the trimmed value for the
+                ' TODAY test and pass crit.Value to DateTime.Parse, which accepts surrounding
+                ' spaces.
                 If Not crit.Value Is Nothing Then sValue = crit.Value.ToString.Trim
                 If Not crit.Value2 Is Nothing Then sValue2 = crit.Value2.ToString.Trim
 
@@ -61,9 +62,9 @@ Partial Public Class usrViewGeneric
                 Dim sAlias As String = Nothing
                 Dim fieldType As FieldDataType = Nothing
 
-                ' Only Contact and Company set fieldType. Group and Opportunity leave it at its
-                ' default of 0, so their criteria always take the type 0 path below. On that path,
-                ' operators 1, 2, 0, 5 and 9 all become exact equality.
+                ' Each table's descriptor supplies the alias and fieldType. A field of type 0 takes
+                ' the type 0 path below. On that path, operators 1, 2, 0, 5 and 9 all become
+                ' exact equality.
                 Select Case HostTableName
                     Case ACTData.ACTTableName.Contact
                         Dim contactField As ContactFieldDescriptor = Gallanex.Common.Classes.Contacts.GetContactFieldDescriptorByANY(crit.Column.DisplayName, HostFramework)
@@ -76,9 +77,11 @@ Partial Public Class usrViewGeneric
                     Case ACTData.ACTTableName.Group
                         Dim groupField As GroupFieldDescriptor = Gallanex.Common.Classes.Groups.GetGroupFieldDescriptorByANY(crit.Column.DisplayName, HostFramework)
                         sAlias = groupField.Alias
+                        fieldType = groupField.ACTFieldType
                     Case ACTData.ACTTableName.Opportunity
                         Dim opportunityField As MutableEntityFieldDescriptor = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, crit.Column.DisplayName)
                         sAlias = opportunityField.Alias
+                        fieldType = opportunityField.ACTFieldType
                 End Select
 
                 ' This is the fallback name built from the entity and display name. It is replaced
@@ -101,56 +104,56 @@ Partial Public Class usrViewGeneric
                             ' date, or DateTime.Parse throws and the method returns an empty
                             ' filter. ToShortDateString writes dates in the current culture's
                             ' short pattern.
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = "(" & sField & "  >= '" & Now.Date.ToShortDateString & "' AND " & sField & " < '" & Now.Date.AddDays(1).ToShortDateString & "') "
                                 Case Else
                                     sCriteria = "(" & sField & "  >= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "' AND " & sField & "<'" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "')"
                             End Select
                         ElseIf crit.Operator = CType(14, OperatorEnum) OrElse crit.Operator = CType(4, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = "(" & sField & "  < '" & Now.Date.ToShortDateString & "' OR " & sField & " >= '" & Now.Date.AddDays(1).ToShortDateString & "') "
                                 Case Else
                                     sCriteria = "(" & sField & "  < '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "' OR " & sField & ">='" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "')"
                             End Select
                         ElseIf crit.Operator = CType(5, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & " > '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & " >= '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(10, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & ">= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & ">= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(6, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & " >= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & " >= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(11, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & " <= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(7, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & "< '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & "< '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(8, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
@@ -172,7 +175,7 @@ Partial Public Class usrViewGeneric
                         ElseIf crit.Operator = CType(19, OperatorEnum) Then
                             sCriteria = " DATEPART(YEAR, " & sField & ") =" & CLng(Val(crit.Value.ToString)).ToString
                         ElseIf crit.Operator = CType(15, OperatorEnum) Then
-                            Select Case crit.Value.ToString.ToUpper
+                            Select Case sValue.ToUpper
                                 Case "TODAY"
                                     sCriteria = sField & "< '" & Now.Date.ToShortDateString & "'"
                                 Case Else

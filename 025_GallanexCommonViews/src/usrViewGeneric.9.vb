@@ -118,7 +118,7 @@ Partial Public Class usrViewGeneric
                             ' "TODAY" is matched without regard to case. Any other text goes
                             ' through Date.Parse, which throws on a non-date; the Catch then logs
                             ' the error and the function returns an empty string.
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = "(" & strName & "  >= '" & Now.Date.ToShortDateString & "' AND " & _
                                     strName & " < '" & Now.Date.AddDays(1).ToShortDateString & "') "
@@ -131,7 +131,7 @@ Partial Public Class usrViewGeneric
                               ctr.Operator = ACT.Framework.Lookups.OperatorEnum.DoesNotContainTheText Then
                             ' The negation is the complement of the Equal range: earlier than the
                             ' day, or on or after the next day.
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = "(" & strName & "  < '" & Now.Date.ToShortDateString & "' OR " & _
                                     strName & " >= '" & Now.Date.AddDays(1).ToShortDateString & "') "
@@ -141,42 +141,42 @@ Partial Public Class usrViewGeneric
                             End Select
 
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.After Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & " > '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & " > '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.GreaterThanOrEqual Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & ">= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & ">= '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.OnOrAfter Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & " >= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & " >= '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.LessThanOrEqual Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & " < '" & Date.Parse(ctr.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Before Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & "< '" & Now.Date.ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & "< '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.OnOrBefore Then
-                            Select Case ctr.Value.ToString.ToUpper
+                            Select Case valueString.ToUpper
                                 Case "TODAY"
                                     stroneCriteria = strName & " <= '" & Now.Date.ToShortDateString & "'"
                                 Case Else
@@ -204,7 +204,7 @@ Partial Public Class usrViewGeneric
                                 stroneCriteria = " DATEPART(YEAR, " + strName + ") =" & Val(ctr.Value.ToString)
 
                             ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.daysInTheLast Then
-                                Select Case ctr.Value.ToString.ToUpper
+                                Select Case valueString.ToUpper
                                     Case "TODAY"
                                         stroneCriteria = strName & "< '" & Now.Date.ToShortDateString & "'"
                                     Case Else
