@@ -597,7 +597,7 @@ Public Class frmSetProducts
         ' on Enter from any cell.
         If Asc(e.KeyChar) = Keys.Enter Then
             ' Automatically calculate the fields as per Opportunity's template.
-            If Not Me.GridEXSingle.GetRow.DataRow Is Nothing Then
+            If Me.GridEXSingle.GetRow IsNot Nothing AndAlso Not Me.GridEXSingle.GetRow.DataRow Is Nothing Then
                 ' The new-row line has no DataRow, hence the check above.
                 Opportunities.LineItemAdd(HostFramework, Me.GridEXSingle.GetRow.DataRow.item("ID").ToString(), Me.Opportunity, GridEXSingle, ProductTable)
             End If

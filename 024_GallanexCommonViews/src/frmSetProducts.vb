@@ -553,7 +553,9 @@ Public Class frmSetProducts
         ' Adds the row under the cursor to the opportunity at once and leaves the dialog open.
         ' Opportunity, GridEx and ProductTable must be set by the caller before the form is shown,
         ' since they are passed straight through.
-        Gallanex.Common.Classes.Opportunities.LineItemAdd(Me.HostFramework, GridEXSingle.GetRow().DataRow.item("ID").ToString(), Me.Opportunity, Me.GridEx, Me.ProductTable)
+        If GridEXSingle.GetRow() IsNot Nothing AndAlso GridEXSingle.GetRow().RowType = RowType.Record Then
+            Gallanex.Common.Classes.Opportunities.LineItemAdd(Me.HostFramework, GridEXSingle.GetRow().DataRow.item("ID").ToString(), Me.Opportunity, Me.GridEx, Me.ProductTable)
+        End If
 
     End Sub
 
@@ -561,7 +563,7 @@ Public Class frmSetProducts
     Private Sub GridEXSixxxngle_DoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
                     Handles GridEXSingle.KeyPress
         ' Enter does the same as a double-click on the current row.
-        If Asc(e.KeyChar) = Keys.Enter Then
+        If Asc(e.KeyChar) = Keys.Enter AndAlso GridEXSingle.GetRow() IsNot Nothing AndAlso GridEXSingle.GetRow().RowType = RowType.Record Then
             Gallanex.Common.Classes.Opportunities.LineItemAdd(Me.HostFramework, GridEXSingle.GetRow().DataRow.item("ID").ToString(), Me.Opportunity, Me.GridEx, Me.ProductTable)
         End If
 

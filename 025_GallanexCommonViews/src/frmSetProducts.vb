@@ -421,7 +421,7 @@ Public Class frmSetProducts
     ''' </summary>
     Private Sub GridEXSixxxngle_DoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles GridEXSingle.KeyPress
         If Asc(e.KeyChar) = 13 Then
-            If Not GridEXSingle.GetRow.DataRow Is Nothing Then
+            If GridEXSingle.GetRow IsNot Nothing AndAlso Not GridEXSingle.GetRow.DataRow Is Nothing Then
                 Gallanex.Common.Classes.Opportunities.LineItemAdd(Me.HostFramework, GridEXSingle.GetRow.DataRow.item("ID").ToString, Me.Opportunity, Me.GridEx, Me.ProductTable)
             End If
         End If
