@@ -308,8 +308,8 @@ Public Class frmActivitySeries
     Private Sub TimeLine1_ItemChanged(ByVal sender As Object, ByVal e As Global.Janus.Windows.TimeLine.ItemChangeEventArgs) Handles Timeline1.ItemChanged
         Try
 
-            Dim Item As Janus.Windows.TimeLine.TimeLineItem = Timeline1.GetItemAt
-            ' When no item is under the pointer, the first selected item is used instead.
+            Dim Item As Janus.Windows.TimeLine.TimeLineItem = e.Item
+            ' When the event carries no item, the first selected item is used instead.
             If Item Is Nothing Then Item = Timeline1.SelectedItems(0)
             If Item IsNot Nothing Then
                 Dim Activity As Act.Framework.Activities.Activity = Item.Tag

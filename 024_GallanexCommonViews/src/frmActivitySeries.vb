@@ -395,14 +395,14 @@ Public Class frmActivitySeries
     End Sub
 
     ''' <summary>
-    ''' Writes a dragged or resized item back to its activity. The item under the mouse is used
+    ''' Writes a dragged or resized item back to its activity. The event's item is used
     ''' first, then the first selected item. With no selection, SelectedItems(0) throws, and the
     ''' exception is caught and logged.
     ''' </summary>
     Private Sub TimeLine1_ItemChanged(ByVal sender As Object, ByVal e As Janus.Windows.TimeLine.ItemChangeEventArgs) Handles Timeline1.ItemChanged
         Try
 
-            Dim cliclkedItem As TimeLineItem = Timeline1.GetItemAt()
+            Dim cliclkedItem As TimeLineItem = e.Item
             If cliclkedItem Is Nothing Then
 
                 cliclkedItem = CType(Timeline1.SelectedItems(0), TimeLineItem)

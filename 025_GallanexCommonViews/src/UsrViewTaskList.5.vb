@@ -109,7 +109,7 @@ Partial Public Class UsrViewTaskList
         RefreshTaskList()
     End Sub
 
-    Private Sub RemoveHandlersForHost()
+    Friend Sub RemoveHandlersForHost()
         If HostApplication IsNot Nothing Then
             RemoveHandler HostApplication.AfterLogon, AddressOf HostApplicationAfterLogon
             RemoveHandler HostApplication.BeforeLogoff, AddressOf HostApplicationBeforeLogoff

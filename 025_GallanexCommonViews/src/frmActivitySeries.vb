@@ -27,7 +27,7 @@ Public Class frmActivitySeries
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
-        Me.HostFramework = HostFramework
+        Me.HostApplication = HostApplication
         ' Add any initialization after the InitializeComponent() call.
         Me.HostFramework = HostFramework
         Me.Activity = Activity
@@ -57,10 +57,13 @@ Public Class frmActivitySeries
 
     End Sub
     ''' <summary>
-    ''' Handlers are detached only while the framework is still logged on; otherwise they stay
-    ''' attached.
+    ''' The task list leaves the host's logon, logoff, closing and View Refresh events. The
+    ''' framework's handlers are detached only while the framework is still logged on; otherwise
+    ''' they stay attached.
     ''' </summary>
     Private Sub meclose(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        usrViewTaskList.RemoveHandlersForHost()
+        usrViewTaskList.ACTRefreshMenu = Nothing
         If HostFramework.IsLoggedOn Then
             RemoveHandler Me.HostFramework.Activities.CreateActivityComplete, AddressOf Me.ACTAPP_CreateActivityComplete
             RemoveHandler Me.HostFramework.Activities.UpdateActivityComplete, AddressOf Me.ACTAPP_UpdateActivityComplete
@@ -306,8 +309,8 @@ Public Class frmActivitySeries
 
     Private Sub TimeLine1_ItemChanged(ByVal sender As Object, ByVal e As Janus.Windows.TimeLine.ItemChangeEventArgs) Handles Timeline1.ItemChanged
         Try
-            Dim titem As Janus.Windows.TimeLine.TimeLineItem = Timeline1.GetItemAt
-            ' If no item is under the pointer, the first selected item is used. If nothing is
+            Dim titem As Janus.Windows.TimeLine.TimeLineItem = e.Item
+            ' If the event carries no item, the first selected item is used. If nothing is
             ' selected either, the index throws and the error is only logged.
             If titem Is Nothing Then titem = Timeline1.SelectedItems(0)
             If Not titem Is Nothing Then

@@ -3,5 +3,7 @@ namespace Janus.Windows.TimeLine
 {
     public class ItemChangeEventArgs : System.EventArgs
     {
+        /// <summary>The item that was changed.</summary>
+        public TimeLineItem Item { get; set; }
     }
 }
