@@ -250,6 +250,7 @@ Partial Public Class usrViewGeneric
             oCB.TableNameRule = PreferencesEntity.ColorRulesFileName
 
             oCB.ShowDialog(Me.usrGridExGeneric.GridEX.RootTable)
+            oCB.Dispose()
             ' Colors are refreshed however the dialog was closed.
             RefreshColors(PreferencesEntity.ColorRulesFileName, True)
         Catch ex As Exception
@@ -526,10 +527,12 @@ Partial Public Class usrViewGeneric
             Me.usrGridExGeneric.FilterEditor1.Reload()
             Me.RefreshList()
             frms.Close()
+            frms.Dispose()
 
 
         Catch ex As Exception
             LogError.Write(ex, "OpenColumnLayouts")
+            Me.GridEXAddHandlers()
         End Try
     End Sub
 
@@ -550,6 +553,7 @@ Partial Public Class usrViewGeneric
             Me.LoadDetailsLayoutList()
             Me.RefreshList()
             Frm.Close()
+            Frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "OpenDesignerLayouts")
         End Try
@@ -567,6 +571,7 @@ Partial Public Class usrViewGeneric
             Dim frmDesigner As New frmGridExDesigner(Me.HostApplication, Me.HostFramework, Me.usrGridExGeneric.GridEX, Me.HostTableName, Me.EntityName, Me.EntityManager, Me.oDSEntityItems, Me.oDSSubEntities, Me.Preferences)
             Dim result As DialogResult = DialogResult.Cancel
             result = frmDesigner.ShowDialog(Me.ParentForm)
+            frmDesigner.Dispose()
 
             ' OK saves and reloads the layout, Cancel saves preferences only, and Yes opens the
             ' column layout manager in add-new mode. Any other result does nothing here.
