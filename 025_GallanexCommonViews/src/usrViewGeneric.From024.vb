@@ -252,9 +252,11 @@ Partial Public Class usrViewGeneric
                     Dim Value2 As String = ""
                     If FilterCondition.Value1 IsNot Nothing Then Value1 = FilterCondition.Value1.ToString()
                     If FilterCondition.Value2 IsNot Nothing Then Value2 = FilterCondition.Value2.ToString()
-                    ' An empty Value1 returns at once, so this node's sub-conditions are dropped
-                    ' as well, not just its own comparison.
-                    If Value1 = String.Empty Then
+                    ' An empty Value1 returns at once, except for null tests, so this node's
+                    ' sub-conditions are dropped as well, not just its own comparison.
+                    If Value1 = String.Empty AndAlso _
+                       FilterCondition.ConditionOperator <> Janus.Data.ConditionOperator.IsNull AndAlso _
+                       FilterCondition.ConditionOperator <> Janus.Data.ConditionOperator.NotIsNull Then
                         Return String.Empty
                     End If
                     ' The column expression is always built as character data, whatever the
@@ -266,46 +268,46 @@ Partial Public Class usrViewGeneric
 
                         ' For dates, BeginsWith, EndsWith and Contains become plain equality on
                         ' the date, and NotContains becomes inequality. Dates are written as #...#
-                        ' using the current culture's short date format.
+                        ' in invariant month/day/year format.
                         If FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.BeginsWith OrElse _
                             FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.EndsWith OrElse _
                             FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Contains OrElse _
                             FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Equal Then
 
-                            WhereClause &= "= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotContains OrElse _
                            FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotEqual Then
 
-                            WhereClause &= "<> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "<> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThan Then
 
-                            WhereClause &= "> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThanOrEqualTo Then
 
-                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThan Then
 
-                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
 
-                            WhereClause &= "<= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "<= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
 
                             ' Between repeats the column expression so that each bound is a full
                             ' comparison joined by AND.
-                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "# AND " &
-                                    ColumnSelect & "<= #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToShortDateString() & "#"
+                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND " &
+                                    ColumnSelect & "<= #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
 
-                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToShortDateString() & "# OR  " &
-                                    ColumnSelect & " > #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToShortDateString() & "#"
+                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# OR  " &
+                                    ColumnSelect & " > #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Then
 
@@ -420,8 +422,8 @@ Partial Public Class usrViewGeneric
                                 Case TypeCode.Boolean
                                     WhereClause &= " = '" & Value1.Replace("'", "''") & "'"
                                 Case Else
-                                    WhereClause &= " <= '" & Value1.Replace("'", "''") & "' OR  " _
-                                                     & ColumnSelect & " >= '" & Value2.Replace("'", "''") & "'"
+                                    WhereClause &= " < '" & Value1.Replace("'", "''") & "' OR  " _
+                                                     & ColumnSelect & " > '" & Value2.Replace("'", "''") & "'"
                             End Select
 
                         End If
