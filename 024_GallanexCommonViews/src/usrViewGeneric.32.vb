@@ -259,6 +259,7 @@ Partial Public Class usrViewGeneric
 #Region "Selector Handlers - Attach Contacts to Entity"
     Private Sub AttachToContacts()
         Dim pickerDialog As ContactPickerDialog = Nothing
+        Dim oldCursor As Cursor = Nothing
         Try
             ' At least one row must be selected before the picker is shown.
             If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -303,7 +304,7 @@ Partial Public Class usrViewGeneric
                         oProgressBar.Show()
                         oProgressBar.Refresh()
                     End If
-                    Dim oldCursor As Cursor = Cursor.Current
+                    oldCursor = Cursor.Current
                     Cursor.Current = Cursors.WaitCursor
                     For Each row As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
                         ' Only record rows are processed; group and other non-record rows in the
@@ -349,6 +350,7 @@ Partial Public Class usrViewGeneric
             LogError.Write(ex, "AttachToContacts")
         Finally
             If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If oldCursor IsNot Nothing Then Cursor.Current = oldCursor
             If pickerDialog IsNot Nothing Then pickerDialog.Dispose()
         End Try
 

@@ -532,6 +532,7 @@ Partial Public Class usrViewGeneric
     Private Sub AttachToContacts()
         '-----------------------------------------------------------------------------------------------------------------------------
         Dim dlgPicker As ContactPickerDialog = Nothing
+        Dim curPrevious As System.Windows.Forms.Cursor = Nothing
         Try
 
             If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -597,7 +598,7 @@ Partial Public Class usrViewGeneric
                             oProgressBar.Refresh()
                         End If
 
-                        Dim curPrevious As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
+                        curPrevious = System.Windows.Forms.Cursor.Current
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
                         For Each oItem As GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
@@ -651,6 +652,7 @@ Partial Public Class usrViewGeneric
             LogError.Write(ex, "AttachToContacts")
         Finally
             If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            If curPrevious IsNot Nothing Then System.Windows.Forms.Cursor.Current = curPrevious
             If dlgPicker IsNot Nothing Then dlgPicker.Dispose()
         End Try
 
