@@ -44,6 +44,7 @@ Partial Public Class usrViewGeneric
   ''' </summary>
   Private Sub FieldSwap()
     Dim oField As frmSwap = Nothing
+    Dim currentCursor As Cursor = Nothing
     Try
       ' show the field swap window
       oField = New frmSwap(Me.EntityManager)
@@ -51,7 +52,7 @@ Partial Public Class usrViewGeneric
         ' Both fields must be chosen. If either is missing, the OK result is ignored without a
         ' message.
         If (Not oField.FieldDescriptorFrom Is Nothing) And (Not oField.FieldDescriptorInto Is Nothing) Then
-          Dim currentCursor As Cursor = Cursor.Current
+          currentCursor = Cursor.Current
           Cursor.Current = Cursors.WaitCursor
 
           ' When checked, only selected rows change. When unchecked, every row changes after a
@@ -159,6 +160,7 @@ Partial Public Class usrViewGeneric
        MessageBoxDefaultButton.Button1)
     Finally
       If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If currentCursor IsNot Nothing Then Cursor.Current = currentCursor
       If oField IsNot Nothing Then oField.Dispose()
     End Try
 
@@ -169,12 +171,13 @@ Partial Public Class usrViewGeneric
   ''' its value.
   ''' </summary>
   Private Sub FieldCopy()
+    Dim currentCursor As Cursor = Nothing
     Try
       ' show the field copy window
       Dim oField As frmCopy = New frmCopy(Me.EntityManager)
       If oField.ShowDialog() = DialogResult.OK Then
         If (Not oField.FieldDescriptorFrom Is Nothing) And (Not oField.FieldDescriptorInto Is Nothing) Then
-          Dim currentCursor As Cursor = Cursor.Current
+          currentCursor = Cursor.Current
           Cursor.Current = Cursors.WaitCursor
 
           If oField.chkReplaceSelectedRowsOnly.Checked = True Then
@@ -261,6 +264,9 @@ Partial Public Class usrViewGeneric
        MessageBoxButtons.OK, _
        MessageBoxIcon.Exclamation, _
        MessageBoxDefaultButton.Button1)
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If currentCursor IsNot Nothing Then Cursor.Current = currentCursor
     End Try
   End Sub
 
@@ -273,6 +279,7 @@ Partial Public Class usrViewGeneric
   ''' items were selected.
   ''' </summary>
   Private Sub MarkCompleted()
+    Dim currentCursor As Cursor = Nothing
     Try
       ' With nothing selected, no record is changed.
       If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -288,7 +295,7 @@ Partial Public Class usrViewGeneric
           oProgressBar.Show()
           oProgressBar.Refresh()
         End If
-        Dim currentCursor As Cursor = Cursor.Current
+        currentCursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
 
         ' Counted for each record that is updated, so the message reports those records.
@@ -330,8 +337,15 @@ Partial Public Class usrViewGeneric
     Catch ex As PermissionDeniedException
       MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
     Catch ex As Exception
-      ' Unlike the field swap and copy, other failures here are only logged, not shown.
+      ' Other failures are logged and shown, as in the field swap and copy.
       LogError.Write(ex, "MarkCompleted")
+      MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v4", _
+       MessageBoxButtons.OK, _
+       MessageBoxIcon.Exclamation, _
+       MessageBoxDefaultButton.Button1)
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If currentCursor IsNot Nothing Then Cursor.Current = currentCursor
     End Try
   End Sub
 
@@ -479,9 +493,9 @@ Partial Public Class usrViewGeneric
         oDialogSaveFile.Title = "Impact - Contact List Plus"
         If oDialogSaveFile.ShowDialog(Me) = DialogResult.OK Then
           ' save the lookup to file
-          Dim oStream As New IO.FileStream(oDialogSaveFile.FileName, IO.FileMode.Create)
-          Me.HostFramework.Lookups.SaveLookupCriteria(oLookupCriteria, oStream)
-          oStream.Close()
+          Using oStream As New IO.FileStream(oDialogSaveFile.FileName, IO.FileMode.Create)
+            Me.HostFramework.Lookups.SaveLookupCriteria(oLookupCriteria, oStream)
+          End Using
           ' refresh user list of lookups
           Me.RefreshOptionsUI()
         End If

@@ -181,6 +181,7 @@ Partial Public Class usrViewGeneric
 
   Private Sub FieldSwap()
     Dim f As frmSwap
+    Dim oCursor As System.Windows.Forms.Cursor = Nothing
 
     Try
       f = New frmSwap(Me.EntityManager)
@@ -191,7 +192,7 @@ Partial Public Class usrViewGeneric
           If Not f.FieldDescriptorFrom Is Nothing And Not f.FieldDescriptorInto Is Nothing Then
 
 
-          Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
+          oCursor = System.Windows.Forms.Cursor.Current
           System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
           'Replace only selected rows
@@ -303,6 +304,7 @@ Partial Public Class usrViewGeneric
 
     Finally
       If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If oCursor IsNot Nothing Then System.Windows.Forms.Cursor.Current = oCursor
       If f IsNot Nothing Then f.Dispose()
     End Try
 
@@ -310,6 +312,7 @@ Partial Public Class usrViewGeneric
 
   Private Sub FieldCopy()
     Dim f As frmCopy
+    Dim oCursor As System.Windows.Forms.Cursor = Nothing
 
     Try
       f = New frmCopy(Me.EntityManager)
@@ -318,7 +321,7 @@ Partial Public Class usrViewGeneric
           If Not f.FieldDescriptorFrom Is Nothing And Not f.FieldDescriptorInto Is Nothing Then
 
 
-          Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
+          oCursor = System.Windows.Forms.Cursor.Current
           System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
           'Replace only selected rows
@@ -429,6 +432,9 @@ Partial Public Class usrViewGeneric
                       MessageBoxIcon.Exclamation, _
                       MessageBoxDefaultButton.Button1)
 
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If oCursor IsNot Nothing Then System.Windows.Forms.Cursor.Current = oCursor
     End Try
 
   End Sub
@@ -534,6 +540,7 @@ Partial Public Class usrViewGeneric
 
   Private Sub MarkCompleted()
     Dim intCount As Integer
+    Dim oCursor As System.Windows.Forms.Cursor = Nothing
 
     Try
       ' Like MarkRecordManager, this works only on the selection and stops early when nothing is
@@ -553,7 +560,7 @@ Partial Public Class usrViewGeneric
         oProgressBar.Refresh()
       End If
 
-      Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
+      oCursor = System.Windows.Forms.Cursor.Current
       System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
       ' The count is raised for each record that is updated and is the number reported at the
@@ -601,6 +608,13 @@ Partial Public Class usrViewGeneric
 
     Catch ex As Exception
       LogError.Write(ex, "MarkCompleted")
+      MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v5", _
+                      MessageBoxButtons.OK, _
+                      MessageBoxIcon.Exclamation, _
+                      MessageBoxDefaultButton.Button1)
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If oCursor IsNot Nothing Then System.Windows.Forms.Cursor.Current = oCursor
     End Try
 
   End Sub

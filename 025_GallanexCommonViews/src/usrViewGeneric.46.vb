@@ -221,9 +221,9 @@ Partial Public Class usrViewGeneric
 
                     ' FileMode.Create overwrites a file that already exists. The dialog's
                     ' overwrite prompt is the only check before that.
-                    Dim fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
-                    HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
-                    fs.Close()
+                    Using fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
+                        HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
+                    End Using
 
                     ' The options UI is refreshed only after a file was written. Cancelling the
                     ' dialog leaves it unchanged.
@@ -313,9 +313,9 @@ Partial Public Class usrViewGeneric
 
                 If SaveDlg.ShowDialog(Me) = DialogResult.OK Then
 
-                    Dim fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
-                    HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
-                    fs.Close()
+                    Using fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
+                        HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
+                    End Using
 
                     RefreshOptionsUI()
                 End If
@@ -405,9 +405,9 @@ Partial Public Class usrViewGeneric
 
                 If SaveDlg.ShowDialog(Me) = DialogResult.OK Then
 
-                    Dim fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
-                    HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
-                    fs.Close()
+                    Using fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
+                        HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
+                    End Using
 
                     RefreshOptionsUI()
                 End If
@@ -499,9 +499,9 @@ Partial Public Class usrViewGeneric
 
                 If SaveDlg.ShowDialog(Me) = DialogResult.OK Then
 
-                    Dim fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
-                    HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
-                    fs.Close()
+                    Using fs As New IO.FileStream(SaveDlg.FileName, IO.FileMode.Create)
+                        HostFramework.Lookups.SaveLookupCriteria(Criteria, fs)
+                    End Using
 
                     RefreshOptionsUI()
                 End If
