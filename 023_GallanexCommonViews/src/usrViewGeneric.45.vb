@@ -441,34 +441,34 @@ Partial Public Class usrViewGeneric
 
                         cEntity = Nothing
                         Try
-                        For Each oCurId As Guid In EntityIDS
-                            cEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(oCurId, Me.EntityManager)
+                            For Each oCurId As Guid In EntityIDS
+                                cEntity = Gallanex.Common.Classes.CustomSubEntity.GetCustomSubEntityByGuid(oCurId, Me.EntityManager)
 
-                            ' An ID that no longer loads is skipped and leaves success unchanged.
-                            ' If the first ID fails to load, success is still False and the loop
-                            ' stops at once.
-                            If cEntity Is Nothing = False Then
-                                Dim successItem As Boolean = False
-                                success = Gallanex.Common.Classes.CustomSubEntity.SubEntityItemDelete(Me.EntityBindingSource, cEntity)
-                                ' Once any delete has been attempted, the list is refreshed even
-                                ' when the caller passed False.
-                                NeedtoRefresh = True
-                            End If
-                            If oProgressBar.Visible = True Then
-                                oProgressBar.ProgressBar1.PerformStep()
-                            End If
+                                ' An ID that no longer loads is skipped and leaves success unchanged.
+                                ' If the first ID fails to load, success is still False and the loop
+                                ' stops at once.
+                                If cEntity Is Nothing = False Then
+                                    Dim successItem As Boolean = False
+                                    success = Gallanex.Common.Classes.CustomSubEntity.SubEntityItemDelete(Me.EntityBindingSource, cEntity)
+                                    ' Once any delete has been attempted, the list is refreshed even
+                                    ' when the caller passed False.
+                                    NeedtoRefresh = True
+                                End If
+                                If oProgressBar.Visible = True Then
+                                    oProgressBar.ProgressBar1.PerformStep()
+                                End If
 
-                            ' DoEvents lets the progress bar repaint between deletes. It also lets
-                            ' other queued UI input run while the loop is in progress.
-                            Windows.Forms.Application.DoEvents()
-                            ' The loop stops at the first failed delete, and the remaining records
-                            ' are not attempted. The returned value reflects the last record
-                            ' processed.
-                            If success = False Then Exit For
+                                ' DoEvents lets the progress bar repaint between deletes. It also lets
+                                ' other queued UI input run while the loop is in progress.
+                                Windows.Forms.Application.DoEvents()
+                                ' The loop stops at the first failed delete, and the remaining records
+                                ' are not attempted. The returned value reflects the last record
+                                ' processed.
+                                If success = False Then Exit For
 
-                        Next
-                        AddGridEXHandlers()
-                        AddHostAppplicationHandlers()
+                            Next
+                            AddGridEXHandlers()
+                            AddHostAppplicationHandlers()
 
                         Finally
                             oProgressBar.Close()

@@ -124,46 +124,46 @@ Partial Public Class usrViewGeneric
                     ' rows but not at 1000.
                     lShow = IIf(dsResults.Tables(0).Rows.Count > 1000, True, False)
                     Using x As New frmProgressBar
-                    x.Text = "Collapsing Rows (Show one row per record is ON)"
-                    If lShow Then
-                        ' The maximum equals the row count because the loop performs one step
-                        ' per row.
-                        x.ProgressBar1.Maximum = dsResults.Tables(0).Rows.Count
-                        x.Visible = True
-                        x.Show()
-                        x.Refresh()
-                    End If
-                    Dim ht As New Dictionary(Of String, String)
-                    Dim drTodelete As New ArrayList
-                    For Each r As DataRow In dsResults.Tables(0).Rows
+                        x.Text = "Collapsing Rows (Show one row per record is ON)"
                         If lShow Then
-                            x.ProgressBar1.PerformStep()
-                            ' Lets the progress form repaint during a long collapse. Input is
-                            ' processed while the loop runs.
-                            Application.DoEvents()
+                            ' The maximum equals the row count because the loop performs one step
+                            ' per row.
+                            x.ProgressBar1.Maximum = dsResults.Tables(0).Rows.Count
+                            x.Visible = True
+                            x.Show()
+                            x.Refresh()
                         End If
-                        Dim s As String = r.Item(sKeyField).ToString
-                        ' The first row seen for each key is kept. Later rows with the same
-                        ' key are merged into the first row Select returns for that key, then
-                        ' queued for deletion.
-                        If ht.ContainsKey(s) Then
-                            Dim drToMerge() As DataRow = Nothing
-                            ' Select parses the key as a GUID here, so a key value that is not
-                            ' a GUID makes Select throw, and the whole call falls to the catch
-                            ' and returns an empty DataSet.
-                            drToMerge = dsResults.Tables(0).Select("(  [" & EntityName & " " & EntityName & "ID] = CONVERT('" & s.ToString & "',System.Guid) )")
-                            If drToMerge.Length > 0 Then MergeRows("CONTACT", drToMerge(0), r)
-                            ' Removal is deferred to the loop below because removing rows from
-                            ' Rows while it is being enumerated throws.
-                            drTodelete.Add(r)
-                        Else
-                            ht.Add(s, s)
-                        End If
-                    Next
-                    For Each r As DataRow In drTodelete
-                        dsResults.Tables(0).Rows.Remove(r)
-                    Next
-                    If lShow Then x.Close()
+                        Dim ht As New Dictionary(Of String, String)
+                        Dim drTodelete As New ArrayList
+                        For Each r As DataRow In dsResults.Tables(0).Rows
+                            If lShow Then
+                                x.ProgressBar1.PerformStep()
+                                ' Lets the progress form repaint during a long collapse. Input is
+                                ' processed while the loop runs.
+                                Application.DoEvents()
+                            End If
+                            Dim s As String = r.Item(sKeyField).ToString
+                            ' The first row seen for each key is kept. Later rows with the same
+                            ' key are merged into the first row Select returns for that key, then
+                            ' queued for deletion.
+                            If ht.ContainsKey(s) Then
+                                Dim drToMerge() As DataRow = Nothing
+                                ' Select parses the key as a GUID here, so a key value that is not
+                                ' a GUID makes Select throw, and the whole call falls to the catch
+                                ' and returns an empty DataSet.
+                                drToMerge = dsResults.Tables(0).Select("(  [" & EntityName & " " & EntityName & "ID] = CONVERT('" & s.ToString & "',System.Guid) )")
+                                If drToMerge.Length > 0 Then MergeRows("CONTACT", drToMerge(0), r)
+                                ' Removal is deferred to the loop below because removing rows from
+                                ' Rows while it is being enumerated throws.
+                                drTodelete.Add(r)
+                            Else
+                                ht.Add(s, s)
+                            End If
+                        Next
+                        For Each r As DataRow In drTodelete
+                            dsResults.Tables(0).Rows.Remove(r)
+                        Next
+                        If lShow Then x.Close()
                     End Using
                 End If
 

@@ -324,20 +324,20 @@ Partial Public Class usrViewGeneric
                             AddHandler CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
                             Try
 
-                            ' EventAddNew is forwarded as EventNew only while this call runs.
-                            ' The handler is removed right after.
-                            iCSN = CustomSubEntity.SubEntityItemAddToBindingSource(Me.HostApplication, Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing, Me.usrGridExGeneric.GridEX, oContactList, oCompanyList, oGroupList, OpportunityList, Me.PreferencesEntity, Me.Preferences, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName, String.Empty, String.Empty, frmSubEntityItemEditGallanex, True)
+                                ' EventAddNew is forwarded as EventNew only while this call runs.
+                                ' The handler is removed right after.
+                                iCSN = CustomSubEntity.SubEntityItemAddToBindingSource(Me.HostApplication, Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing, Me.usrGridExGeneric.GridEX, oContactList, oCompanyList, oGroupList, OpportunityList, Me.PreferencesEntity, Me.Preferences, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName, String.Empty, String.Empty, frmSubEntityItemEditGallanex, True)
 
 
-                            If Not iCSN Is Nothing Then
-                                RefreshList()
+                                If Not iCSN Is Nothing Then
+                                    RefreshList()
 
-                                SplitContainerSetRecordPosition(iCSN)
+                                    SplitContainerSetRecordPosition(iCSN)
 
-                                ' After the refresh, the grid row is moved to match the
-                                ' binding source position of the new item.
-                                Me.usrGridExGeneric.GridEX.Row = Me.EntityBindingSource.Position
-                            End If
+                                    ' After the refresh, the grid row is moved to match the
+                                    ' binding source position of the new item.
+                                    Me.usrGridExGeneric.GridEX.Row = Me.EntityBindingSource.Position
+                                End If
 
                             Finally
                                 RemoveHandler CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
@@ -411,102 +411,102 @@ Partial Public Class usrViewGeneric
                 Me.GridEXRemoveHandlers()
                 Try
 
-                'Fire Before Edit Event
-                iCSNArg = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity)
-                ' A handler that sets Cancel skips the edit. Handlers are still restored and
-                ' the list still refreshed.
-                RaiseEvent EventBeforeEdit(cSubEntityItem, iCSNArg)
+                    'Fire Before Edit Event
+                    iCSNArg = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity)
+                    ' A handler that sets Cancel skips the edit. Handlers are still restored and
+                    ' the list still refreshed.
+                    RaiseEvent EventBeforeEdit(cSubEntityItem, iCSNArg)
 
-                iRowIndex = Me.usrGridExGeneric.GridEX.Row
+                    iRowIndex = Me.usrGridExGeneric.GridEX.Row
 
-                If iCSNArg.Cancel = False Then
-                    'Check if the ACTSubEntity is setup to edit in popup window.
-                    bIsDetailsView = True
-                    Select Case Me.EntityViewMode
-                        Case EntityViewMode.Grid_View
+                    If iCSNArg.Cancel = False Then
+                        'Check if the ACTSubEntity is setup to edit in popup window.
+                        bIsDetailsView = True
+                        Select Case Me.EntityViewMode
+                            Case EntityViewMode.Grid_View
 
-                        Case EntityViewMode.Details_View
-                            If (Me.Preferences.GetValue("SubEntity.DetailsView.EditInPopupWindow") = "FALSE") Then
-                                bIsDetailsView = False
+                            Case EntityViewMode.Details_View
+                                If (Me.Preferences.GetValue("SubEntity.DetailsView.EditInPopupWindow") = "FALSE") Then
+                                    bIsDetailsView = False
+                                End If
+                            Case EntityViewMode.List_View
+                                If (Me.Preferences.GetValue("SubEntity.ListView.EditInPopupWindow") = "FALSE") Then
+                                    bIsDetailsView = False
+                                End If
+                            Case Else
+                                bIsDetailsView = True
+                        End Select
+
+                        ' Inline editing happens in the details pane, so this only makes sure the
+                        ' pane is visible.
+                        If bIsDetailsView = False Then
+                            'Collapse frmSubEntity and show the frmSubEntityItemEditGallanex full screen
+
+                            If Me.SplitContainerGetViewMode = GallanexEnumorators.SplitterMode.FullScreen Then Me.SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.HorizontalView, False)
+                        Else
+
+
+                            '====================================
+                            'Get the parentype from the Note and find the parent entity - IE Company, Contact or Group
+
+
+                            Dim sParentEntityName As String = String.Empty
+                            Dim oParentCustomSubEntityItem As CustomSubEntityGallanex = Nothing
+                            Dim oParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+                            Dim cParentCSNId As Guid
+
+                            ' The parent is found from the ParentEntityName and ParentEntityID
+                            ' fields. An empty name passes no parent to the edit form.
+                            ' ParentEntityID must hold a Guid string, otherwise New Guid throws
+                            ' and the exception is logged.
+                            iCustomSubEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
+                            sParentEntityName = CType(iCustomSubEntityFieldDescriptor.GetValue(cSubEntityItem), String)
+
+                            If sParentEntityName <> String.Empty Then
+                                iCustomSubEntityParentFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
+                                cParentCSNId = New Guid(iCustomSubEntityParentFieldDescriptor.GetValue(cSubEntityItem).ToString)
+
+                                ' An unknown parent entity name gives no manager, so the parent
+                                ' item stays Nothing.
+                                oParentEntityManager = CustomSubEntity.GetEntityManager(Me.HostFramework, sParentEntityName)
+                                If Not oParentEntityManager Is Nothing Then
+                                    oParentCustomSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(cParentCSNId, oParentEntityManager)
+                                End If
                             End If
-                        Case EntityViewMode.List_View
-                            If (Me.Preferences.GetValue("SubEntity.ListView.EditInPopupWindow") = "FALSE") Then
-                                bIsDetailsView = False
+
+                            '==========================
+                            'Check if the frmSubEntityItemEditGallanex has already been allocated, then there is no need to instantise new, just assign it to the frmSubEntityItemEditGallanex instance
+                            If frmSubEntityItemEditGallanex Is Nothing Then
+                                frmSubEntityItemEditGallanex = New frmSubEntityItemEditGallanex(Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, Me.usrGridExGeneric.GridEX, PreferencesEntity, Preferences, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName)
                             End If
-                        Case Else
-                            bIsDetailsView = True
-                    End Select
-
-                    ' Inline editing happens in the details pane, so this only makes sure the
-                    ' pane is visible.
-                    If bIsDetailsView = False Then
-                        'Collapse frmSubEntity and show the frmSubEntityItemEditGallanex full screen
-
-                        If Me.SplitContainerGetViewMode = GallanexEnumorators.SplitterMode.FullScreen Then Me.SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.HorizontalView, False)
-                    Else
 
 
-                        '====================================
-                        'Get the parentype from the Note and find the parent entity - IE Company, Contact or Group
+                            ' LastModified is captured before the edit and compared after it. A
+                            ' changed value is the signal that the item was saved.
+                            dtLastModified = CType(cSubEntityItem, MutableEntity).LastModified
+                            'Pass the same frmSubEntityItemEditGallanex as it is allocated, only allcated by reference so that any changes made inside this function will reflect changes interms of form rectangle back to the calling pointer.
+                            CustomSubEntity.SubEntityItemEdit(Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, cSubEntityItem, oParentEntityManager, oParentCustomSubEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity, Me.Preferences, True, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName, frmSubEntityItemEditGallanex)
+                            ' The item is re-read by Id so the after-edit handlers see the stored
+                            ' state, not the instance passed in.
+                            cSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.Id, Me.EntityManager)
 
 
-                        Dim sParentEntityName As String = String.Empty
-                        Dim oParentCustomSubEntityItem As CustomSubEntityGallanex = Nothing
-                        Dim oParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-                        Dim cParentCSNId As Guid
+                            'Fire After Edit Event
+                            iCSNArg = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity)
+                            RaiseEvent EventAfterEdit(cSubEntityItem, iCSNArg)
 
-                        ' The parent is found from the ParentEntityName and ParentEntityID
-                        ' fields. An empty name passes no parent to the edit form.
-                        ' ParentEntityID must hold a Guid string, otherwise New Guid throws
-                        ' and the exception is logged.
-                        iCustomSubEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
-                        sParentEntityName = CType(iCustomSubEntityFieldDescriptor.GetValue(cSubEntityItem), String)
-
-                        If sParentEntityName <> String.Empty Then
-                            iCustomSubEntityParentFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
-                            cParentCSNId = New Guid(iCustomSubEntityParentFieldDescriptor.GetValue(cSubEntityItem).ToString)
-
-                            ' An unknown parent entity name gives no manager, so the parent
-                            ' item stays Nothing.
-                            oParentEntityManager = CustomSubEntity.GetEntityManager(Me.HostFramework, sParentEntityName)
-                            If Not oParentEntityManager Is Nothing Then
-                                oParentCustomSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(cParentCSNId, oParentEntityManager)
+                            If dtLastModified <> cSubEntityItem.LastModified Then
+                                RaiseEvent EventAfterSave(cSubEntityItem, iCSNArg)
                             End If
+
+                            '====================================================
+                            'Refresh list view
+                            '==================================
+
+                            Me.SetCustomEntityDataRowByID(EntityBindingSource.Current.id, True)
                         End If
 
-                        '==========================
-                        'Check if the frmSubEntityItemEditGallanex has already been allocated, then there is no need to instantise new, just assign it to the frmSubEntityItemEditGallanex instance
-                        If frmSubEntityItemEditGallanex Is Nothing Then
-                            frmSubEntityItemEditGallanex = New frmSubEntityItemEditGallanex(Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, Me.usrGridExGeneric.GridEX, PreferencesEntity, Preferences, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName)
-                        End If
-
-
-                        ' LastModified is captured before the edit and compared after it. A
-                        ' changed value is the signal that the item was saved.
-                        dtLastModified = CType(cSubEntityItem, MutableEntity).LastModified
-                        'Pass the same frmSubEntityItemEditGallanex as it is allocated, only allcated by reference so that any changes made inside this function will reflect changes interms of form rectangle back to the calling pointer.
-                        CustomSubEntity.SubEntityItemEdit(Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, cSubEntityItem, oParentEntityManager, oParentCustomSubEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity, Me.Preferences, True, Preferences.PreferenceFolderShared & CurrentDetailsLayoutFileName, frmSubEntityItemEditGallanex)
-                        ' The item is re-read by Id so the after-edit handlers see the stored
-                        ' state, not the instance passed in.
-                        cSubEntityItem = CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.Id, Me.EntityManager)
-
-
-                        'Fire After Edit Event
-                        iCSNArg = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, Me.PreferencesEntity)
-                        RaiseEvent EventAfterEdit(cSubEntityItem, iCSNArg)
-
-                        If dtLastModified <> cSubEntityItem.LastModified Then
-                            RaiseEvent EventAfterSave(cSubEntityItem, iCSNArg)
-                        End If
-
-                        '====================================================
-                        'Refresh list view
-                        '==================================
-
-                        Me.SetCustomEntityDataRowByID(EntityBindingSource.Current.id, True)
                     End If
-
-                End If
 
                 Finally
                     AddHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler

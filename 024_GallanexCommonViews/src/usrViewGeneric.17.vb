@@ -111,36 +111,36 @@ Partial Public Class usrViewGeneric
 
                             Dim bSuccess As Boolean = False
                             Try
-                            Dim oGridEXRow As GridEXSelectedItem
-                            For Each oGridEXRow In Me.usrGridExGeneric.GridEX.SelectedItems
-                                If oGridEXRow.RowType = Janus.Windows.GridEX.RowType.Record Then
-                                    Dim oItem As CustomSubEntityGallanex = Nothing
-                                    If oGridEXRow.RowType = Janus.Windows.GridEX.RowType.Record Then oItem = Me.GetSubEntityItem(oGridEXRow.GetRow)
-                                    ' A row that resolves to no item leaves bSuccess as it was, so
-                                    ' if it is the first one, the loop stops there.
-                                    If oItem Is Nothing = False Then
-                                        Dim oArgs As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(oItem, CType(EntityBindingSource.Current, CustomSubEntityGallanex), EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity)
-                                        RaiseEvent EventBeforeDelete(oItem, oArgs)
-                                        If Not oArgs.Cancel Then
-                                            bSuccess = CustomSubEntity.SubEntityItemDelete(EntityBindingSource, oItem)
-                                            ' The args are built again after the delete, so
-                                            ' handlers see the binding source's Current as it is
-                                            ' after the removal.
-                                            oArgs = New CustomEntityItemEventArgs(oItem, CType(EntityBindingSource.Current, CustomSubEntityGallanex), EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity)
-                                            RaiseEvent EventAfterDelete(oItem, oArgs)
-                                        Else
-                                            bSuccess = False
+                                Dim oGridEXRow As GridEXSelectedItem
+                                For Each oGridEXRow In Me.usrGridExGeneric.GridEX.SelectedItems
+                                    If oGridEXRow.RowType = Janus.Windows.GridEX.RowType.Record Then
+                                        Dim oItem As CustomSubEntityGallanex = Nothing
+                                        If oGridEXRow.RowType = Janus.Windows.GridEX.RowType.Record Then oItem = Me.GetSubEntityItem(oGridEXRow.GetRow)
+                                        ' A row that resolves to no item leaves bSuccess as it was, so
+                                        ' if it is the first one, the loop stops there.
+                                        If oItem Is Nothing = False Then
+                                            Dim oArgs As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(oItem, CType(EntityBindingSource.Current, CustomSubEntityGallanex), EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity)
+                                            RaiseEvent EventBeforeDelete(oItem, oArgs)
+                                            If Not oArgs.Cancel Then
+                                                bSuccess = CustomSubEntity.SubEntityItemDelete(EntityBindingSource, oItem)
+                                                ' The args are built again after the delete, so
+                                                ' handlers see the binding source's Current as it is
+                                                ' after the removal.
+                                                oArgs = New CustomEntityItemEventArgs(oItem, CType(EntityBindingSource.Current, CustomSubEntityGallanex), EntityName, EntityManager, EntityBindingSource, Me.usrGridExGeneric.GridEX, PreferencesEntity)
+                                                RaiseEvent EventAfterDelete(oItem, oArgs)
+                                            Else
+                                                bSuccess = False
+                                            End If
                                         End If
+                                        If oProgressBar.Visible Then oProgressBar.ProgressBar1.PerformStep()
+                                        ' Lets the progress form repaint between deletes.
+                                        Application.DoEvents()
+                                        ' The loop stops on the first cancel or failed delete. Records
+                                        ' already deleted stay deleted, and the return value only
+                                        ' tells how the last attempt went.
+                                        If Not bSuccess Then Exit For
                                     End If
-                                    If oProgressBar.Visible Then oProgressBar.ProgressBar1.PerformStep()
-                                    ' Lets the progress form repaint between deletes.
-                                    Application.DoEvents()
-                                    ' The loop stops on the first cancel or failed delete. Records
-                                    ' already deleted stay deleted, and the return value only
-                                    ' tells how the last attempt went.
-                                    If Not bSuccess Then Exit For
-                                End If
-                            Next
+                                Next
 
                             Finally
                                 oProgressBar.Close()

@@ -361,27 +361,27 @@ Partial Public Class usrViewGeneric
 
             Using objfrmOpenFilters As New frmOpenFilters(HostApplication, HostFramework, Me.EntityViewMode, EntityTabMode, Me.HostApplicationType, HostTableName, EntityName, Preferences, RuntimeMode, StartDataSetPath, DisconnectedDatabaseName, UniquePreferenceFolderName)
 
-            If objfrmOpenFilters.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                objfrmOpenFilters.Hide()
+                If objfrmOpenFilters.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    objfrmOpenFilters.Hide()
 
-                ' Preferences must be reloaded before the options UI and the date range are read,
-                ' since both come from the filter just chosen.
-                LoadPreferences()
+                    ' Preferences must be reloaded before the options UI and the date range are read,
+                    ' since both come from the filter just chosen.
+                    LoadPreferences()
 
-                RefreshOptionsUI()
+                    RefreshOptionsUI()
 
-                Dim CurrentDateRange As String = PreferencesEntity.GetValue(Me.EntityName & ".Filter.CurrentDateRange")
+                    Dim CurrentDateRange As String = PreferencesEntity.GetValue(Me.EntityName & ".Filter.CurrentDateRange")
 
-                ' An empty stored range selects row 0, and "3" selects row 3. A non-numeric value
-                ' makes CInt throw, so the catch logs it, the list is not refreshed and None is
-                ' returned.
-                Me.GridEX_DateRange.Row = CInt(IIf(CurrentDateRange = String.Empty, 0, CurrentDateRange))
+                    ' An empty stored range selects row 0, and "3" selects row 3. A non-numeric value
+                    ' makes CInt throw, so the catch logs it, the list is not refreshed and None is
+                    ' returned.
+                    Me.GridEX_DateRange.Row = CInt(IIf(CurrentDateRange = String.Empty, 0, CurrentDateRange))
 
-                RefreshList()
+                    RefreshList()
 
-                Return Windows.Forms.DialogResult.OK
+                    Return Windows.Forms.DialogResult.OK
 
-            End If
+                End If
 
             End Using
 
@@ -470,11 +470,11 @@ Partial Public Class usrViewGeneric
 
             Using ofrmAbout As New frmAboutTables(HostApplication, HostFramework, 10, oDSSubEntities, 1, 1, "", "", Preferences)
 
-            If ofrmAbout.ShowDialog(HostApplication) = DialogResult.OK Then
+                If ofrmAbout.ShowDialog(HostApplication) = DialogResult.OK Then
 
-                LoadPreferences()
+                    LoadPreferences()
 
-            End If
+                End If
 
             End Using
 

@@ -411,49 +411,49 @@ Partial Public Class usrViewGeneric
                                 AddHandler Gallanex.Common.Classes.CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew
                                 Try
 
-                                EntitySub = CustomSubEntity.SubEntityItemAddToBindingSource _
-                         ( _
-                         Me.HostApplication, _
-                    Me.HostFramework, _
-                    Me.EntityViewMode, _
-                    Me.EntityTabMode, Me.EntityName, _
-                    EntityManager, _
-                    EntityBindingSource, _
-                    Nothing, _
-                    Nothing, _
-                    Me.usrGridExGeneric.GridEX, _
-                    EntityContacts, _
-                    EntityCompanies, _
-                    EntityGroups, _
-                    EntityOpportunity, _
-                    Me.PreferencesEntity, _
-                    Me.Preferences, _
-                    PreferencesEntity.PreferenceFolderShared & Me.CurrentDetailsLayoutFileName, _
-                       String.Empty, _
-                       String.Empty, _
-                      frmSubEntityItemEditGallanex, True)
-                                If Not EntitySub Is Nothing Then
+                                    EntitySub = CustomSubEntity.SubEntityItemAddToBindingSource _
+                             ( _
+                             Me.HostApplication, _
+                        Me.HostFramework, _
+                        Me.EntityViewMode, _
+                        Me.EntityTabMode, Me.EntityName, _
+                        EntityManager, _
+                        EntityBindingSource, _
+                        Nothing, _
+                        Nothing, _
+                        Me.usrGridExGeneric.GridEX, _
+                        EntityContacts, _
+                        EntityCompanies, _
+                        EntityGroups, _
+                        EntityOpportunity, _
+                        Me.PreferencesEntity, _
+                        Me.Preferences, _
+                        PreferencesEntity.PreferenceFolderShared & Me.CurrentDetailsLayoutFileName, _
+                           String.Empty, _
+                           String.Empty, _
+                          frmSubEntityItemEditGallanex, True)
+                                    If Not EntitySub Is Nothing Then
 
-                                    RefreshList()
-                                    SplitContainerSetRecordPosition(EntitySub)
+                                        RefreshList()
+                                        SplitContainerSetRecordPosition(EntitySub)
 
-                                    ' This keeps the grid's selected row on the binding source
-                                    ' position just set for the new item.
-                                    Me.usrGridExGeneric.GridEX.Row = EntityBindingSource.Position
+                                        ' This keeps the grid's selected row on the binding source
+                                        ' position just set for the new item.
+                                        Me.usrGridExGeneric.GridEX.Row = EntityBindingSource.Position
 
-                                End If
-                                ' A DialogResult of None is read as the form having been
-                                ' closed rather than just hidden. Controls are unbound first,
-                                ' then the binding source is cleared, then the form is
-                                ' disposed, so no disposed control stays bound to
-                                ' EntityBindingSource. Dropping the reference makes the next
-                                ' new or edit build a fresh form.
-                                If frmSubEntityItemEditGallanex.DialogResult = Windows.Forms.DialogResult.None Then 'The form has been closed
-                                    frmSubEntityItemEditGallanex.UnBindControls() ' Ensure that no more controls remain bound to the EntityBindingSource
-                                    frmSubEntityItemEditGallanex.ClearEntityBindingSource() ' Ensure that the EntityBindingSource is fully removed from the form
-                                    frmSubEntityItemEditGallanex.Dispose()
-                                    frmSubEntityItemEditGallanex = Nothing
-                                End If
+                                    End If
+                                    ' A DialogResult of None is read as the form having been
+                                    ' closed rather than just hidden. Controls are unbound first,
+                                    ' then the binding source is cleared, then the form is
+                                    ' disposed, so no disposed control stays bound to
+                                    ' EntityBindingSource. Dropping the reference makes the next
+                                    ' new or edit build a fresh form.
+                                    If frmSubEntityItemEditGallanex.DialogResult = Windows.Forms.DialogResult.None Then 'The form has been closed
+                                        frmSubEntityItemEditGallanex.UnBindControls() ' Ensure that no more controls remain bound to the EntityBindingSource
+                                        frmSubEntityItemEditGallanex.ClearEntityBindingSource() ' Ensure that the EntityBindingSource is fully removed from the form
+                                        frmSubEntityItemEditGallanex.Dispose()
+                                        frmSubEntityItemEditGallanex = Nothing
+                                    End If
 
                                 Finally
                                     RemoveHandler Gallanex.Common.Classes.CustomSubEntity.EventAddNew, AddressOf CustomSubEntity_EventAddNew

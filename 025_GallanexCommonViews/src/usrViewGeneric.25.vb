@@ -77,188 +77,188 @@ Partial Public Class usrViewGeneric
             GridEXRemoveHandlers()
             Try
 
-            ' Handlers of EventBeforeEdit can set Cancel on these args. The current binding-source
-            ' item is passed as well as the item being edited.
-            Dim cea As New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
+                ' Handlers of EventBeforeEdit can set Cancel on these args. The current binding-source
+                ' item is passed as well as the item being edited.
+                Dim cea As New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
 
-            'then raise the BeforeEdit event
-            RaiseEvent EventBeforeEdit(cSubEntityItem, cea)
+                'then raise the BeforeEdit event
+                RaiseEvent EventBeforeEdit(cSubEntityItem, cea)
 
-            EditingActive = True
+                EditingActive = True
 
-            'if the edition has not been canceled
-            If cea.Cancel = False Then
-                Dim iEditMode As Integer = 0
+                'if the edition has not been canceled
+                If cea.Cancel = False Then
+                    Dim iEditMode As Integer = 0
 
-                ' SINGLE or any unrecognised value gives 0 (shared edit form), MULTIPLE gives 1
-                ' (one window per record) and DETAILS gives 2 (no form, only the splitter
-                ' changes). View modes other than Details and List always use 0.
-                Select Case EntityViewMode
-                    Case GallanexEnumorators.EntityViewMode.Details
-                        If Preferences.GetValue("SubEntity.DetailsView.EditMode") = "SINGLE" Then
+                    ' SINGLE or any unrecognised value gives 0 (shared edit form), MULTIPLE gives 1
+                    ' (one window per record) and DETAILS gives 2 (no form, only the splitter
+                    ' changes). View modes other than Details and List always use 0.
+                    Select Case EntityViewMode
+                        Case GallanexEnumorators.EntityViewMode.Details
+                            If Preferences.GetValue("SubEntity.DetailsView.EditMode") = "SINGLE" Then
+                                iEditMode = 0
+                            ElseIf Preferences.GetValue("SubEntity.DetailsView.EditMode") = "MULTIPLE" Then
+                                iEditMode = 1
+                            ElseIf Preferences.GetValue("SubEntity.DetailsView.EditMode") = "DETAILS" Then
+                                iEditMode = 2
+                            Else
+                                iEditMode = 0
+                            End If
+                        Case GallanexEnumorators.EntityViewMode.List
+                            If Preferences.GetValue("SubEntity.ListView.EditMode") = "SINGLE" Then
+                                iEditMode = 0
+                            ElseIf Preferences.GetValue("SubEntity.ListView.EditMode") = "MULTIPLE" Then
+                                iEditMode = 1
+                            ElseIf Preferences.GetValue("SubEntity.ListView.EditMode") = "DETAILS" Then
+                                iEditMode = 2
+                            Else
+                                iEditMode = 0
+                            End If
+                        Case Else
                             iEditMode = 0
-                        ElseIf Preferences.GetValue("SubEntity.DetailsView.EditMode") = "MULTIPLE" Then
-                            iEditMode = 1
-                        ElseIf Preferences.GetValue("SubEntity.DetailsView.EditMode") = "DETAILS" Then
-                            iEditMode = 2
-                        Else
-                            iEditMode = 0
-                        End If
-                    Case GallanexEnumorators.EntityViewMode.List
-                        If Preferences.GetValue("SubEntity.ListView.EditMode") = "SINGLE" Then
-                            iEditMode = 0
-                        ElseIf Preferences.GetValue("SubEntity.ListView.EditMode") = "MULTIPLE" Then
-                            iEditMode = 1
-                        ElseIf Preferences.GetValue("SubEntity.ListView.EditMode") = "DETAILS" Then
-                            iEditMode = 2
-                        Else
-                            iEditMode = 0
-                        End If
-                    Case Else
-                        iEditMode = 0
-                End Select
+                    End Select
 
 
-                Select Case iEditMode
-                    ' No form opens in this mode and intReturn stays None, so neither AfterEdit
-                    ' nor the final refresh happens.
-                    Case 2
-                        'toggle split panel to turn off
-                        If SplitContainerGetViewMode() = GallanexEnumorators.SplitterMode.DynamicDouble Then
-                            Call SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.DynamicRight, False)
-                        End If
-                    Case Else
-
-                        ' Get ParentEntity ... this is important to get the binding entity relationship
-                        Dim cParentSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-                        Dim cParentSubEntityItem As CustomSubEntityGallanex = Nothing
-                        Dim sParentEntityName As String = String.Empty
-                        Dim ParentEntityID As New Guid
-                        Dim cMutableEntityFieldDescriptor As CustomEntityFieldDescriptor
-
-                        cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
-                        ' A Nothing value converts to a Nothing string, which VB compares equal to
-                        ' String.Empty. An item without ParentEntityName therefore skips the
-                        ' parent lookup and passes Nothing for both parent arguments.
-                        sParentEntityName = CType(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem), String)
-                        If sParentEntityName <> String.Empty Then
-                            cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
-                            ' New Guid throws on text that is not in a GUID format. The outer
-                            ' Catch logs it and no edit form opens.
-                            ParentEntityID = New Guid(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem).ToString)
-
-                            cParentSubEntityManager = Classes.CustomSubEntity.GetEntityManager(HostFramework, sParentEntityName)
-                            If cParentSubEntityManager IsNot Nothing Then
-                                cParentSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ParentEntityID, cParentSubEntityManager)
+                    Select Case iEditMode
+                        ' No form opens in this mode and intReturn stays None, so neither AfterEdit
+                        ' nor the final refresh happens.
+                        Case 2
+                            'toggle split panel to turn off
+                            If SplitContainerGetViewMode() = GallanexEnumorators.SplitterMode.DynamicDouble Then
+                                Call SplitContainerSetViewMode(GallanexEnumorators.SplitterMode.DynamicRight, False)
                             End If
-                        End If
+                        Case Else
 
-                        ' The layout comes from the shared preference folder when the file exists
-                        ' there. Otherwise the path is built under the workgroup folder as
-                        ' Gallanex\Toolkit\EntityName\, and that path is not checked for existence.
-                        Dim DetailsLayoutFileName As String = PreferencesEntity.PreferenceFolderShared & CurrentDetailsLayoutFileName
-                        Dim LayoutfileExists As Boolean = System.IO.File.Exists(DetailsLayoutFileName)
-                        If LayoutfileExists = False Then
-                            DetailsLayoutFileName = String.Format("{0}\Gallanex\Toolkit\{1}\{2}", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, EntityName, CurrentDetailsLayoutFileName)
-                        End If
+                            ' Get ParentEntity ... this is important to get the binding entity relationship
+                            Dim cParentSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+                            Dim cParentSubEntityItem As CustomSubEntityGallanex = Nothing
+                            Dim sParentEntityName As String = String.Empty
+                            Dim ParentEntityID As New Guid
+                            Dim cMutableEntityFieldDescriptor As CustomEntityFieldDescriptor
 
-                        ' Only one window is opened per record. An existing window for this ID is
-                        ' brought to the front and restored from minimised instead of opening
-                        ' another.
-                        If iEditMode = 1 Then
-                            'Show all in new window
-                            If IsfrmSubEntityItemEditOpen(cSubEntityItem.ID, True) = False Then
-                                ' This is a separate BindingSource over the same EntityList,
-                                ' positioned on this item's key. Moving within the new window
-                                ' therefore does not move the grid's EntityBindingSource.
-                                Dim EntityBindingSourceSingleContact As New BindingSource
-                                EntityBindingSourceSingleContact.DataSource = EntityList
-                                EntityBindingSourceSingleContact.Position = EntityList.IndexOfKey(cSubEntityItem.ID)
-                                EntityBindingSourceSingleContact.ResetCurrentItem()
+                            cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
+                            ' A Nothing value converts to a Nothing string, which VB compares equal to
+                            ' String.Empty. An item without ParentEntityName therefore skips the
+                            ' parent lookup and passes Nothing for both parent arguments.
+                            sParentEntityName = CType(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem), String)
+                            If sParentEntityName <> String.Empty Then
+                                cMutableEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
+                                ' New Guid throws on text that is not in a GUID format. The outer
+                                ' Catch logs it and no edit form opens.
+                                ParentEntityID = New Guid(DirectCast(cMutableEntityFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntityItem).ToString)
 
-                                Dim frm As frmSubEntityItemEditGallanex
-                                frm = New Classes.frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.SubEntity, EntityViewMode, EntityTabMode, EntityManager, EntityBindingSourceSingleContact, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, DetailsLayoutFileName)
-                                frm.ShowInTaskbar = True
-
-                                AddHandler frm.FormClosed, AddressOf frmSubEntityItemEdit_FormClosed
-
-                                intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, False, DetailsLayoutFileName, frm)
-                                ' The window is tracked only after SubEntityItemEdit returns.
-                                ' IsfrmSubEntityItemEditOpen and ClosefrmSubEntityItemEdit search
-                                ' this list and skip disposed entries, which stay in it.
-                                aryfrmSubEntityItem.Add(frm)
-
-                            End If
-                        Else
-
-                            ' The shared form is created once and reused for later edits until a
-                            ' None result disposes it.
-                            If frmSubEntityItemEditGallanex Is Nothing Then
-                                frmSubEntityItemEditGallanex = New Classes.frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.SubEntity, EntityViewMode, EntityTabMode, EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, DetailsLayoutFileName)
-                            End If
-
-                            'keep track of if we save the item already
-                            'so we can decide wether or not to raise AfterSave
-                            'Preserve editing time of the item
-                            Dim dtLastEdited As Date = cSubEntityItem.LastModified
-                            ' bMultiMonitor is the negation of AvailViewsRow.MultiMonitor and
-                            ' stays False when there is no AvailViewsRow.
-                            ' RefreshEditFormListEventHandler is attached to the form's shared
-                            ' close event only when it is False.
-                            Dim bMultiMonitor As Boolean = False
-                            If AvailViewsRow IsNot Nothing Then
-                                bMultiMonitor = Not AvailViewsRow.MultiMonitor
-                            End If
-
-                            If bMultiMonitor = False Then
-                                AddHandler Classes.frmSubEntityItemEditGallanex.EventFormClose, RefreshEditFormListEventHandler
-                            End If
-
-                            intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, bMultiMonitor, DetailsLayoutFileName, frmSubEntityItemEditGallanex)
-
-                            If intReturn = DialogResult.OK Or intReturn = DialogResult.Yes Then
-                                Application.DoEvents()
-
-                                ' The item is reloaded from the manager instead of reusing the
-                                ' passed instance, so AfterEdit and the LastModified comparison
-                                ' see the saved state.
-                                cSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.ID, EntityManager)
-                                cea = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
-
-                                'raise the AfterEdit event
-                                RaiseEvent EventAfterEdit(cSubEntityItem, cea)
-
-                                ' dtLastEdited was read before the edit and the item has just been
-                                ' reloaded by ID, so AfterSave fires only when the stored
-                                ' LastModified actually changed. Closing with OK without a save
-                                ' raises AfterEdit but not AfterSave.
-                                If Date.Compare(dtLastEdited, cSubEntityItem.LastModified) <> 0 Then
-                                    RaiseEvent EventAfterSave(cSubEntityItem, cea)
+                                cParentSubEntityManager = Classes.CustomSubEntity.GetEntityManager(HostFramework, sParentEntityName)
+                                If cParentSubEntityManager IsNot Nothing Then
+                                    cParentSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ParentEntityID, cParentSubEntityManager)
                                 End If
-                            ElseIf intReturn = DialogResult.None Then
-                                ' A None result disposes the shared form and clears the field, so
-                                ' the next edit builds a fresh one.
-                                frmSubEntityItemEditGallanex.UnBindControls()
-                                frmSubEntityItemEditGallanex.ClearEntityBindingSource()
-                                frmSubEntityItemEditGallanex.Dispose()
-                                frmSubEntityItemEditGallanex = Nothing
                             End If
 
-                        End If
-                End Select
+                            ' The layout comes from the shared preference folder when the file exists
+                            ' there. Otherwise the path is built under the workgroup folder as
+                            ' Gallanex\Toolkit\EntityName\, and that path is not checked for existence.
+                            Dim DetailsLayoutFileName As String = PreferencesEntity.PreferenceFolderShared & CurrentDetailsLayoutFileName
+                            Dim LayoutfileExists As Boolean = System.IO.File.Exists(DetailsLayoutFileName)
+                            If LayoutfileExists = False Then
+                                DetailsLayoutFileName = String.Format("{0}\Gallanex\Toolkit\{1}\{2}", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, EntityName, CurrentDetailsLayoutFileName)
+                            End If
 
-            End If
+                            ' Only one window is opened per record. An existing window for this ID is
+                            ' brought to the front and restored from minimised instead of opening
+                            ' another.
+                            If iEditMode = 1 Then
+                                'Show all in new window
+                                If IsfrmSubEntityItemEditOpen(cSubEntityItem.ID, True) = False Then
+                                    ' This is a separate BindingSource over the same EntityList,
+                                    ' positioned on this item's key. Moving within the new window
+                                    ' therefore does not move the grid's EntityBindingSource.
+                                    Dim EntityBindingSourceSingleContact As New BindingSource
+                                    EntityBindingSourceSingleContact.DataSource = EntityList
+                                    EntityBindingSourceSingleContact.Position = EntityList.IndexOfKey(cSubEntityItem.ID)
+                                    EntityBindingSourceSingleContact.ResetCurrentItem()
+
+                                    Dim frm As frmSubEntityItemEditGallanex
+                                    frm = New Classes.frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.SubEntity, EntityViewMode, EntityTabMode, EntityManager, EntityBindingSourceSingleContact, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, DetailsLayoutFileName)
+                                    frm.ShowInTaskbar = True
+
+                                    AddHandler frm.FormClosed, AddressOf frmSubEntityItemEdit_FormClosed
+
+                                    intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, False, DetailsLayoutFileName, frm)
+                                    ' The window is tracked only after SubEntityItemEdit returns.
+                                    ' IsfrmSubEntityItemEditOpen and ClosefrmSubEntityItemEdit search
+                                    ' this list and skip disposed entries, which stay in it.
+                                    aryfrmSubEntityItem.Add(frm)
+
+                                End If
+                            Else
+
+                                ' The shared form is created once and reused for later edits until a
+                                ' None result disposes it.
+                                If frmSubEntityItemEditGallanex Is Nothing Then
+                                    frmSubEntityItemEditGallanex = New Classes.frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.SubEntity, EntityViewMode, EntityTabMode, EntityManager, EntityBindingSource, Nothing, Nothing, Nothing, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, DetailsLayoutFileName)
+                                End If
+
+                                'keep track of if we save the item already
+                                'so we can decide wether or not to raise AfterSave
+                                'Preserve editing time of the item
+                                Dim dtLastEdited As Date = cSubEntityItem.LastModified
+                                ' bMultiMonitor is the negation of AvailViewsRow.MultiMonitor and
+                                ' stays False when there is no AvailViewsRow.
+                                ' RefreshEditFormListEventHandler is attached to the form's shared
+                                ' close event only when it is False.
+                                Dim bMultiMonitor As Boolean = False
+                                If AvailViewsRow IsNot Nothing Then
+                                    bMultiMonitor = Not AvailViewsRow.MultiMonitor
+                                End If
+
+                                If bMultiMonitor = False Then
+                                    AddHandler Classes.frmSubEntityItemEditGallanex.EventFormClose, RefreshEditFormListEventHandler
+                                End If
+
+                                intReturn = Classes.CustomSubEntity.SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, cSubEntityItem, cParentSubEntityManager, cParentSubEntityItem, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity, Preferences, bMultiMonitor, DetailsLayoutFileName, frmSubEntityItemEditGallanex)
+
+                                If intReturn = DialogResult.OK Or intReturn = DialogResult.Yes Then
+                                    Application.DoEvents()
+
+                                    ' The item is reloaded from the manager instead of reusing the
+                                    ' passed instance, so AfterEdit and the LastModified comparison
+                                    ' see the saved state.
+                                    cSubEntityItem = Classes.CustomSubEntity.GetCustomSubEntityByGuid(cSubEntityItem.ID, EntityManager)
+                                    cea = New CustomEntityItemEventArgs(cSubEntityItem, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
+
+                                    'raise the AfterEdit event
+                                    RaiseEvent EventAfterEdit(cSubEntityItem, cea)
+
+                                    ' dtLastEdited was read before the edit and the item has just been
+                                    ' reloaded by ID, so AfterSave fires only when the stored
+                                    ' LastModified actually changed. Closing with OK without a save
+                                    ' raises AfterEdit but not AfterSave.
+                                    If Date.Compare(dtLastEdited, cSubEntityItem.LastModified) <> 0 Then
+                                        RaiseEvent EventAfterSave(cSubEntityItem, cea)
+                                    End If
+                                ElseIf intReturn = DialogResult.None Then
+                                    ' A None result disposes the shared form and clears the field, so
+                                    ' the next edit builds a fresh one.
+                                    frmSubEntityItemEditGallanex.UnBindControls()
+                                    frmSubEntityItemEditGallanex.ClearEntityBindingSource()
+                                    frmSubEntityItemEditGallanex.Dispose()
+                                    frmSubEntityItemEditGallanex = Nothing
+                                End If
+
+                            End If
+                    End Select
+
+                End If
 
             Finally
-            If HostApplicationType = GallanexEnumorators.HostApplicationType.Relate Then
-                ' Removing first keeps repeated edits from stacking another copy of the
-                ' contact-changed handler.
-                RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
-                AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
-            End If
+                If HostApplicationType = GallanexEnumorators.HostApplicationType.Relate Then
+                    ' Removing first keeps repeated edits from stacking another copy of the
+                    ' contact-changed handler.
+                    RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                    AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                End If
 
-            'Handle Handlers
-            GridEXAddHandlers()
+                'Handle Handlers
+                GridEXAddHandlers()
             End Try
 
             If intReturn = DialogResult.OK Or intReturn = DialogResult.Yes Then
@@ -635,45 +635,45 @@ Partial Public Class usrViewGeneric
                 ' through EntityBindingSource therefore cannot shift the list being walked, and a
                 ' record that is already gone yields Nothing and is skipped.
                 Try
-                For Each ID As Guid In aryIDList
-                    cCustomSubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ID, EntityManager)
+                    For Each ID As Guid In aryIDList
+                        cCustomSubEntity = Classes.CustomSubEntity.GetCustomSubEntityByGuid(ID, EntityManager)
 
-                    'custom entity is deletable
-                    If cCustomSubEntity IsNot Nothing Then
+                        'custom entity is deletable
+                        If cCustomSubEntity IsNot Nothing Then
 
-                        Dim eat As CustomEntityItemEventArgs
-                        eat = New CustomEntityItemEventArgs(cCustomSubEntity, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
-
-                        'raise the before item delete event
-                        RaiseEvent EventBeforeDelete(cCustomSubEntity, eat)
-
-                        'if the deletion has not been canceled
-                        If eat.Cancel = False Then
-                            blnResult = Classes.CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cCustomSubEntity)
-                            ' This is set after any delete attempt, so the list is refreshed once
-                            ' after the loop rather than once per record.
-                            NeedtoRefresh = True
-                            'raise the after item delete event
+                            Dim eat As CustomEntityItemEventArgs
                             eat = New CustomEntityItemEventArgs(cCustomSubEntity, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
-                            RaiseEvent EventAfterDelete(cCustomSubEntity, eat)
-                        Else
-                            'the deletion process was canceled
-                            blnResult = False
+
+                            'raise the before item delete event
+                            RaiseEvent EventBeforeDelete(cCustomSubEntity, eat)
+
+                            'if the deletion has not been canceled
+                            If eat.Cancel = False Then
+                                blnResult = Classes.CustomSubEntity.SubEntityItemDelete(EntityBindingSource, cCustomSubEntity)
+                                ' This is set after any delete attempt, so the list is refreshed once
+                                ' after the loop rather than once per record.
+                                NeedtoRefresh = True
+                                'raise the after item delete event
+                                eat = New CustomEntityItemEventArgs(cCustomSubEntity, EntityBindingSource.Current, EntityName, EntityManager, EntityBindingSource, usrGridExGeneric.GridEX, PreferencesEntity)
+                                RaiseEvent EventAfterDelete(cCustomSubEntity, eat)
+                            Else
+                                'the deletion process was canceled
+                                blnResult = False
+                            End If
+
                         End If
 
-                    End If
+                        If oProgressBar.Visible = True Then oProgressBar.ProgressBar1.PerformStep()
+                        ' DoEvents lets the progress window repaint between deletes.
+                        Application.DoEvents()
 
-                    If oProgressBar.Visible = True Then oProgressBar.ProgressBar1.PerformStep()
-                    ' DoEvents lets the progress window repaint between deletes.
-                    Application.DoEvents()
+                        ' The loop stops at the first cancelled or failed delete. A skipped ID leaves
+                        ' blnResult at its previous value, so it stops the loop only when nothing
+                        ' before it was deleted. The function returns the result of the last record
+                        ' processed.
+                        If blnResult = False Then Exit For
 
-                    ' The loop stops at the first cancelled or failed delete. A skipped ID leaves
-                    ' blnResult at its previous value, so it stops the loop only when nothing
-                    ' before it was deleted. The function returns the result of the last record
-                    ' processed.
-                    If blnResult = False Then Exit For
-
-                Next
+                    Next
 
                 Finally
                     ' Close runs even when the window was never shown, and also after an error.
