@@ -336,7 +336,8 @@ Public Class frmNextNumber
                         If frmReg.radACTField.Checked Then
                             ' Saving a field keeps the prefix before the token, as in "QU-0041<<name>>".
                             Dim FieldToSave As String = "<<" + frmReg.cboACTfields.Text + ">>"
-                            If GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<") > 0 And GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf(">>") <> -1 Then FieldToSave = GridEX1.GetRow.DataRow.item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.item("LastNumber").ToString.IndexOf("<<")) + FieldToSave
+                            Dim LastNumber As String = GridEX1.GetRow.DataRow.item("LastNumber").ToString
+                            If LastNumber.IndexOf("<<") > 0 And LastNumber.IndexOf(">>") <> -1 Then FieldToSave = LastNumber.Substring(0, LastNumber.IndexOf("<<")) + FieldToSave
                             GridEX1.GetRow.DataRow.item("LastNumber") = FieldToSave
                         Else
                             GridEX1.GetRow.DataRow.item("LastNumber") = frmReg.txtNumber.Text

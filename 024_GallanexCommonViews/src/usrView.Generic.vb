@@ -196,7 +196,7 @@ Partial Public Class usrViewGeneric
         ' Any exception skips this entry only; it is logged and the rest of the menu is still
         ' built.
         If Not (y Is Nothing) Then
-          x.Text = usrGridExGeneric.GridEX.RootTable.Columns(AliasText).Caption
+          x.Text = y.Caption
         Else
           x.Text = AliasText
         End If

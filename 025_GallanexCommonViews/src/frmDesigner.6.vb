@@ -465,7 +465,6 @@ Partial Public Class frmDesigner
         Try
             Dim datevis As Boolean = False
             Dim textvis As Boolean = False
-            Dim numbervis As Boolean = False
 
             ' Any other Condition leaves all flags False, which disables the date and value
             ' inputs. pnlColorCondition is only ever enabled here, never disabled.

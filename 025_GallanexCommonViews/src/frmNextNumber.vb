@@ -393,7 +393,8 @@ Partial Public Class frmNextNumber
                         ' before "<<", Random then clears it, and Static overrides both.
                         If frmNextEdit.radACTField.Checked Then
                             Dim Prefix As String = ""
-                            If GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<") > 0 And GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf(">>") <> -1 Then Prefix = GridEX1.GetRow.DataRow.Item("LastNumber").ToString.Substring(0, GridEX1.GetRow.DataRow.Item("LastNumber").ToString.IndexOf("<<"))
+                            Dim LastNumber As String = GridEX1.GetRow.DataRow.Item("LastNumber").ToString
+                            If LastNumber.IndexOf("<<") > 0 And LastNumber.IndexOf(">>") <> -1 Then Prefix = LastNumber.Substring(0, LastNumber.IndexOf("<<"))
                             GridEX1.GetRow.DataRow.Item("LastNumber") = Prefix & "<<" & frmNextEdit.cboACTfields.Text & ">>"
                         Else
                             GridEX1.GetRow.DataRow.Item("LastNumber") = frmNextEdit.txtNumber.Text

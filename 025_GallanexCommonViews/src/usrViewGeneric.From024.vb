@@ -238,6 +238,13 @@ Partial Public Class usrViewGeneric
     End Sub
 
     ''' <summary>
+    ''' A filter value as a date in invariant month/day/year form, whatever the culture.
+    ''' </summary>
+    Private Shared Function FilterDate(ByVal Value As Object) As String
+        Return DateTime.Parse(Value.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
     ''' Builds filter text from a Janus condition tree, recursing into nested conditions. Any
     ''' exception is logged and the result is an empty string, for example when DateTime.Parse
     ''' cannot read a date value.
@@ -274,40 +281,40 @@ Partial Public Class usrViewGeneric
                             FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Contains OrElse _
                             FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Equal Then
 
-                            WhereClause &= "= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "= #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotContains OrElse _
                            FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotEqual Then
 
-                            WhereClause &= "<> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "<> #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThan Then
 
-                            WhereClause &= "> #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "> #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.GreaterThanOrEqualTo Then
 
-                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= ">= #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThan Then
 
-                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "< #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.LessThanOrEqualTo Then
 
-                            WhereClause &= "<= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "<= #" & FilterDate(FilterCondition.Value1) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
 
                             ' Between repeats the column expression so that each bound is a full
                             ' comparison joined by AND.
-                            WhereClause &= ">= #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# AND " &
-                                    ColumnSelect & "<= #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= ">= #" & FilterDate(FilterCondition.Value1) & "# AND " &
+                                    ColumnSelect & "<= #" & FilterDate(FilterCondition.Value2) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
 
-                            WhereClause &= "< #" & DateTime.Parse(FilterCondition.Value1.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# OR  " &
-                                    ColumnSelect & " > #" & DateTime.Parse(FilterCondition.Value2.ToString()).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#"
+                            WhereClause &= "< #" & FilterDate(FilterCondition.Value1) & "# OR  " &
+                                    ColumnSelect & " > #" & FilterDate(FilterCondition.Value2) & "#"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Then
 

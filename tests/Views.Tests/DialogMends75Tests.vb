@@ -8,10 +8,6 @@ Imports Xunit
 ''' </summary>
 Public Class DialogMends75Tests
 
-    Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>
     ''' Save on a new resource set with nothing selected, where the database has no resources, asks for an item and
     ''' leaves the builder open (it set the empty available list's index 0 and threw).
@@ -26,9 +22,9 @@ Public Class DialogMends75Tests
                                          Next
                                      End Sub
             Builder.Show()
-            Find(Of Control)(Builder, "txtSetName").Text = "Rooms"
+            DesignerTests.Find(Of Control)(Builder, "txtSetName").Text = "Rooms"
             Answers.Start()
-            Find(Of Button)(Builder, "uiBtnSave").PerformClick()
+            DesignerTests.Find(Of Button)(Builder, "uiBtnSave").PerformClick()
             Assert.True(Builder.Visible)
             Assert.False(File.Exists(Folder & "Rooms.res"))
         End Using
@@ -44,15 +40,15 @@ Public Class DialogMends75Tests
             Dim Ticks As Integer = 0
             AddHandler Clicks.Tick, Sub()
                                         Ticks += 1
-                                        If Ticks = 1 Then Find(Of Button)(Settings, "UiButton2").PerformClick()
+                                        If Ticks = 1 Then DesignerTests.Find(Of Button)(Settings, "UiButton2").PerformClick()
                                         If Ticks = 2 Then
                                             Clicks.Stop()
-                                            Find(Of Button)(Settings, "uibtnSave").PerformClick()
+                                            DesignerTests.Find(Of Button)(Settings, "uibtnSave").PerformClick()
                                         End If
                                     End Sub
             Clicks.Start()
             Assert.Equal(DialogResult.OK, Settings.ShowDialog())
-            Assert.Equal(CheckState.Checked, Find(Of CheckBox)(Settings, "chkManageMemoryAutomatically").CheckState)
+            Assert.Equal(CheckState.Checked, DesignerTests.Find(Of CheckBox)(Settings, "chkManageMemoryAutomatically").CheckState)
         End Using
     End Sub
 
@@ -83,7 +79,7 @@ Public Class DialogMends75Tests
         Using Editor As New frmRulesOLP(Nothing, Nothing, Nothing, New Gallanex.Common.Classes.Preferences_OpportunityList(Folder, Folder)), Clicks As New Timer With {.Interval = 200}
             AddHandler Clicks.Tick, Sub()
                                         Clicks.Stop()
-                                        Find(Of Button)(Editor, "uiBtnAdd").PerformClick()
+                                        DesignerTests.Find(Of Button)(Editor, "uiBtnAdd").PerformClick()
                                         Editor.Close()
                                     End Sub
             Editor.AryConditions = Rules
