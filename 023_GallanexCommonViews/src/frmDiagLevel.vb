@@ -107,6 +107,7 @@ Public Class frmDiagLevel
 
         ' Every marker is removed first so an unchecked option leaves no file behind; only checked
         ' options are written back below.
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sLogErrorFileNameAndPath))
         IO.File.Delete(sLogErrorFileNameAndPath)
         IO.File.Delete(sDisplayErrorFileNameAndPath)
         IO.File.Delete(sSafeModeFileNameAndPath)

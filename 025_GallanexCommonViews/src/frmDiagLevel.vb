@@ -59,6 +59,7 @@ Public Class frmDiagLevel
     Private Sub uibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uibtnOK.Click
         ' Clearing all three markers first leaves only the current choice on disk. A marker that
         ' is already missing is not an error.
+        Directory.CreateDirectory(Path.GetDirectoryName(sLogErrorFileNameAndPath))
         System.IO.File.Delete(sLogErrorFileNameAndPath)
         System.IO.File.Delete(sDisplayErrorFileNameAndPath)
         System.IO.File.Delete(sSafeModeFileNameAndPath)

@@ -169,6 +169,7 @@ Public Class frmSQLOLEDBDiag
     Private Sub uiBtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClose.Click
         ' Both marker files are removed, then at most one is recreated from the level read in the
         ' constructor. At level 1 neither file is left behind.
+        Directory.CreateDirectory(Path.GetDirectoryName(sLogErrorFileNameAndPath))
         IO.File.Delete(sLogErrorFileNameAndPath)
         IO.File.Delete(sDisplayErrorFileNameAndPath)
 
