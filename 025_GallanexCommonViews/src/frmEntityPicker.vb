@@ -506,6 +506,10 @@ Public Class frmEntityPicker
 
   End Sub
 
+  Private Sub MyBase_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    RemoveHandler usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+  End Sub
+
   Private Sub MyBase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
     Catch Ex As Exception
@@ -591,7 +595,7 @@ Public Class frmEntityPicker
       If SelectedGuid = Nothing Then
         existingIndex = Me.GridEXSelected.Row
       End If
-      Dim arySelectedIDs_Guids(Me.arySelectedIDs.Count) As Guid
+      Dim arySelectedIDs_Guids(Me.arySelectedIDs.Count - 1) As Guid
       Dim intIndex As Integer = 0
       For Each myID As Object In Me.arySelectedIDs
         arySelectedIDs_Guids(intIndex) = CType(myID, Guid)
@@ -706,9 +710,10 @@ Public Class frmEntityPicker
 
   Private Sub GridEXSelected_DeletingRecord(ByVal sender As Object, ByVal e As RowActionCancelEventArgs) Handles GridEXSelected.DeletingRecord
     ' Removes the first matching boxed Guid from arySelectedIDs, then rebuilds the grid from what
-    ' is left.
+    ' is left. The grid's own delete is cancelled because the rebuild already dropped the row.
     Me.arySelectedIDs.Remove(Me.GridEXSelected.GetRow.DataRow.row("ID"))
     RefreshSelected(Nothing)
+    e.Cancel = True
   End Sub
 
   Private Sub RemoveSelected()

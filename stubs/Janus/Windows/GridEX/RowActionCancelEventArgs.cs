@@ -3,5 +3,7 @@ namespace Janus.Windows.GridEX
 {
     public class RowActionCancelEventArgs : System.EventArgs
     {
+        /// <summary>True stops the grid's action on the row.</summary>
+        public bool Cancel { get; set; }
     }
 }
