@@ -133,10 +133,11 @@ Public Class frmNextNumber
             ' here and re-added below to keep exactly one subscription.
             RemoveHandler GridEX1.SelectionChanged, AddressOf GridEX1_SelectionChanged
             Dim mRow As DataRow
-            ' A failure on one row is swallowed so the remaining rows are still computed; that row
-            ' keeps its previous NextNumber.
+            ' A failure on one row is logged and marked on the row, which then cannot be
+            ' selected; the remaining rows are still computed.
             For Each mRow In DataSet1.Tables("NextNumber").Rows
                 Try
+                    mRow.ClearErrors()
                     ' Rows from older files may lack these flags; defaulting them keeps CBool from
                     ' throwing, and the defaults are saved on the next write.
                     If mRow("IsStatic") Is DBNull.Value Then mRow("IsStatic") = False
@@ -198,7 +199,8 @@ Public Class frmNextNumber
                         End If
                     End If
                 Catch ex As Exception
-
+                    mRow.RowError = ex.Message
+                    LogError.Write(ex, "RefreshNextNumberList")
                 End Try
 
             Next
@@ -215,7 +217,7 @@ Public Class frmNextNumber
 
     End Sub
     Private Sub uiBtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSelect.Click
-        If Not GridEX1.GetRow Is Nothing Then
+        If Not GridEX1.GetRow Is Nothing AndAlso Not GridEX1.GetRow.DataRow.Row.HasErrors Then
             ' The value returned is the one computed at refresh, not recomputed here.
             SelectedNumber = GridEX1.GetRow.DataRow.item("NextNumber")
             'check for actfield

@@ -146,9 +146,10 @@ Public Class frmNextNumber
             RemoveHandler GridEX1.SelectionChanged, AddressOf Me.GridEX1_SelectionChanged
 
             For Each row As DataRow In DataSet1.Tables("NextNumber").Rows
-                ' Errors are swallowed per row, so one bad row keeps its old NextNumber while the
+                ' Errors are logged and marked per row, so one bad row cannot be selected while the
                 ' rest are still computed.
                 Try
+                    row.ClearErrors()
                     ' Handle IsStatic nulls
                     If row("IsStatic") Is DBNull.Value Then
                         row("IsStatic") = False
@@ -208,7 +209,8 @@ Public Class frmNextNumber
                         End If
                     End If
                 Catch ex As Exception
-
+                    row.RowError = ex.Message
+                    LogError.Write(ex, "RefreshNextNumberList")
                 End Try
             Next
             AddHandler GridEX1.SelectionChanged, AddressOf Me.GridEX1_SelectionChanged
@@ -223,7 +225,7 @@ Public Class frmNextNumber
     End Sub
 
     Private Sub uiBtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSelect.Click
-        If GridEX1.GetRow IsNot Nothing Then
+        If GridEX1.GetRow IsNot Nothing AndAlso Not GridEX1.GetRow.DataRow.Row.HasErrors Then
             ' The value returned is the preview computed at the last refresh, not a fresh one. For
             ' a random series, the number shown is the number used.
             SelectedNumber = GridEX1.GetRow.DataRow("NextNumber")

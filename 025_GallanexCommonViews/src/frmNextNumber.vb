@@ -170,6 +170,7 @@ Partial Public Class frmNextNumber
             For Each Row As DataRow In DataSet1.Tables("NextNumber").Rows
                 '*** Calculate the next number. ***
                 Try
+                    Row.ClearErrors()
                     ' Rows read from the file may hold nulls here. Comparing DBNull with True
                     ' would throw, so the flags default to False.
                     If Row("IsStatic") Is DBNull.Value Then
@@ -229,6 +230,8 @@ Partial Public Class frmNextNumber
                         End If
                     End If
                 Catch ex As Exception
+                    Row.RowError = ex.Message
+                    LogError.Write(ex, "RefreshNextNumberList")
                 End Try
             Next
 
@@ -249,7 +252,7 @@ Partial Public Class frmNextNumber
     ''' offers the following number.
     ''' </summary>
     Private Sub uiBtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSelect.Click
-        If Not GridEX1.GetRow Is Nothing Then
+        If Not GridEX1.GetRow Is Nothing AndAlso Not GridEX1.GetRow.DataRow.Row.HasErrors Then
             SelectedNumber = GridEX1.GetRow.DataRow.Item("NextNumber")
             ' Merge rows that start with "<<" keep LastNumber unchanged. Rows with a prefix store
             ' the incremented prefix and the field without the " - " separator, so the field is
