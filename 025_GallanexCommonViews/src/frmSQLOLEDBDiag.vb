@@ -9,6 +9,7 @@ Public Class frmSQLOLEDBDiag
     Private Preferences As Classes.Preferences_Impact
     Private DiagResult As Boolean = False
     Private DiagResultString As String = String.Empty
+    Private ToolkitImages As New Dictionary(Of String, System.Drawing.Bitmap)
 
     Friend Property sLogErrorFileNameAndPath As String = String.Empty
     Friend Property sDisplayErrorFileNameAndPath As String = String.Empty
@@ -111,6 +112,13 @@ Public Class frmSQLOLEDBDiag
         runDiagnostics()
     End Sub
 
+    Private Sub frmSQLOLEDBDiag_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        For Each CachedImage As System.Drawing.Bitmap In ToolkitImages.Values
+            CachedImage.Dispose()
+        Next
+        ToolkitImages.Clear()
+    End Sub
+
     Private Sub GridEXViews_FormattingRow(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs) Handles GridEXViews.FormattingRow
         '==============================================================
         'Set Images for gridsubtotals
@@ -143,7 +151,12 @@ Public Class frmSQLOLEDBDiag
                 Dim IconImage As System.Drawing.Bitmap = Gallanex.Common.Utilities.Images.GetEmbeddedBitmapTransparent("List.bmp")
                 Dim DefaultImageName As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & ToolKitName & ".jpg"
                 If File.Exists(DefaultImageName) Then
-                    IconImage = New Bitmap(DefaultImageName)
+                    If Not ToolkitImages.ContainsKey(DefaultImageName) Then
+                        Using FileImage As New Bitmap(DefaultImageName)
+                            ToolkitImages.Add(DefaultImageName, New Bitmap(FileImage))
+                        End Using
+                    End If
+                    IconImage = ToolkitImages(DefaultImageName)
                 End If
                 e.Row.Cells("Connection").Image = IconImage
         End Select
@@ -221,6 +234,8 @@ Public Class frmSQLOLEDBDiag
             Gallanex.Common.Utilities.Computer.SaveTextToFile(CurrentSelectStatment, FileAttachment)
             System.Diagnostics.Process.Start(FileAttachment)
         Catch ex As System.Exception
+            MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            LogError.Write(ex, "uiBtnShowSQLStatment_Click")
         End Try
     End Sub
 
@@ -254,6 +269,8 @@ Public Class frmSQLOLEDBDiag
 
         Try
             Cursor.Current = Cursors.WaitCursor
+            Me.uiBtnRun.Enabled = False
+            Me.uiBtnClose.Enabled = False
             Me.GridEXViews.Enabled = False
             Me.UsrPanelUrlGallanex1.Visible = False
 
@@ -374,6 +391,9 @@ Public Class frmSQLOLEDBDiag
             End If
         Catch ex As System.Exception
             LogError.Write(ex, "runDiagnostics")
+        Finally
+            Me.uiBtnRun.Enabled = True
+            Me.uiBtnClose.Enabled = True
         End Try
     End Sub
     Private Function TestSQLSelect(ByVal cRow As Janus.Windows.GridEX.GridEXRow, ByVal Tablename As String) As Boolean
