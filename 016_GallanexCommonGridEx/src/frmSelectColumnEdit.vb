@@ -187,7 +187,7 @@ Public Class frmSelectColumnEdit
             If Not UiCmbFormat.SelectedValue Is Nothing Then
                 sFormat = ""
                 sFormat = UiCmbFormat.SelectedValue.ToString
-                If sFormat.ToUpper = "Character" Then
+                If sFormat.ToUpper = "CHARACTER" Then
                     sFormat = ""
                 End If
 

@@ -217,7 +217,7 @@ Public Class frmSelectColumnEdit
                 sValue = (Me.UiCmbFormat.SelectedValue).ToString
 
                 ' Old entries would be "Character" which is blank value.
-                If sValue.ToUpper = "Character" Then sValue = ""
+                If sValue.ToUpper = "CHARACTER" Then sValue = ""
 
                 If Not Me.FieldDescriptor Is Nothing Then
                     If (Me.FieldDescriptor.ACTFieldType = FieldDataType.Percent Or Me.FieldDescriptor.ACTFieldType = FieldDataType.Currency _
@@ -399,6 +399,7 @@ Public Class frmSelectColumnEdit
         Dim oDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityNameParent)
         If Not oDescriptor Is Nothing Then _
             Me.EntityManagerParent = Me.HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oDescriptor)
+        If Me.EntityManagerParent Is Nothing Then Exit Sub
 
         ' Fill Database Fields
         Me.UiCmbMathField.Items.Clear()
@@ -1263,6 +1264,7 @@ Public Class frmSelectColumnEdit
 
             Dim oFrmDetail As New Gallanex.Common.GridEx.frmSelectColumnDetails(Me.GridexColumn)
             oFrmDetail.ShowDialog()
+            oFrmDetail.Dispose()
             SetValues(Me.GridexColumn, Me.EntityName)
         Catch ex As Exception
             LogError.Write(ex, "uiBtnDetails_Click")
@@ -1291,6 +1293,7 @@ Public Class frmSelectColumnEdit
                     If Not fld Is Nothing Then
                         Dim oEditDetailFrm As New Gallanex.Common.GridEx.frmSelectColumnDetails(fld)
                         oEditDetailFrm.ShowDialog()
+                        oEditDetailFrm.Dispose()
 
                     Else
                         MessageBox.Show("Could not edit this column : " + Me.GridexColumn.Tag, "Format Column", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1304,6 +1307,7 @@ Public Class frmSelectColumnEdit
                     If Not OpportunityFieldDescriptor Is Nothing Then
                         Dim oEditDetailFrm As New Gallanex.Common.GridEx.frmSelectColumnDetails(OpportunityFieldDescriptor)
                         oEditDetailFrm.ShowDialog()
+                        oEditDetailFrm.Dispose()
 
                     Else
                         MessageBox.Show("Could not edit this column : " + Me.GridexColumn.Tag, "Format Column", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1378,8 +1382,8 @@ Public Class frmSelectColumnEdit
     ''' added.
     ''' </summary>
     Private Sub UiCmbFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiCmbFormat.SelectedIndexChanged
-        If Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "C" Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "G" Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "P" _
-        Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "N" Then
+        If Me.UiCmbFormat.SelectedValue IsNot Nothing AndAlso (Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "C" Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "G" Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "P" _
+        Or Me.UiCmbFormat.SelectedValue.ToString.ToUpper = "N") Then
             Me.numDecimalFormat.Enabled = True
         Else
             Me.numDecimalFormat.Enabled = False

@@ -90,7 +90,7 @@ Public Class wzdListOfComponents
             If Not UiCmbFormat.SelectedValue Is Nothing Then
                 DateString = ""
                 DateString = Me.UiCmbFormat.SelectedValue.ToString
-                If DateString.ToUpper = "Character" Then DateString = ""
+                If DateString.ToUpper = "CHARACTER" Then DateString = ""
 
                 Return DateString
             Else
