@@ -17,6 +17,10 @@ Public Class frmSelectGroupCompany
     ''' </summary>
     Private _SelectedEntityType As EntityType = frmSelectGroupCompany.EntityType.Groups
     Private _EntityName As String = String.Empty
+    ''' <summary>
+    ''' True once the all-fields descriptors have been added to the list for the current type.
+    ''' </summary>
+    Private _AllFieldsAdded As Boolean = False
 
 
     Friend HostFramework As Act.Framework.ActFramework
@@ -308,14 +312,14 @@ Public Class frmSelectGroupCompany
             If uichkAllFields.Checked = True Then
 
                 ' Show all user fields to the avaliable columns
-                If Not (HostFramework Is Nothing) Then
+                If Not (HostFramework Is Nothing) AndAlso Not _AllFieldsAdded Then
                     Select Case SelectedEntityType
                         Case EntityType.Users
                             For Each df As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetFieldDescriptors()
                                 Select Case df.Name
                                     Case "TBL_CONTACT.COMPANYNAME", "TBL_CONTACT.FULLNAME"
                                     Case Else
-                                        _Users.FieldDescriptors.Add(df)
+                                        If Not HasFieldDescriptor(_Users, df.Name) Then _Users.FieldDescriptors.Add(df)
                                 End Select
                             Next
                         Case EntityType.Groups
@@ -335,6 +339,7 @@ Public Class frmSelectGroupCompany
                                 End Select
                             Next
                     End Select
+                    _AllFieldsAdded = True
                 End If
 
                 ' Columns are rebuilt from the widened descriptor list. Auto-resize is turned off
@@ -427,6 +432,16 @@ Public Class frmSelectGroupCompany
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' True when a descriptor with the given name is already on the list.
+    ''' </summary>
+    Private Shared Function HasFieldDescriptor(ByVal List As Act.Framework.Contacts.ContactList, ByVal Name As String) As Boolean
+        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
+            If D.Name = Name Then Return True
+        Next
+        Return False
+    End Function
 
     Private Sub GridEX_Groups_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX_Avaliable.DoubleClick
         AddGroup()

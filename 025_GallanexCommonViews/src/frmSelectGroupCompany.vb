@@ -293,10 +293,10 @@ Public Class frmSelectGroupCompany
                     'loop through and add to the grid
                     Select Case SelectedEntityType
                         Case EntityType.Users
-                            ' FULLNAME and COMPANYNAME were already added in Load, so they are
-                            ' skipped.
+                            ' FULLNAME and COMPANYNAME, and any other field Load already added,
+                            ' are skipped.
                             For Each field As ContactFieldDescriptor In Me.HostFramework.Contacts.GetFieldDescriptors()
-                                If Not (field.Name = "TBL_CONTACT.COMPANYNAME") And Not (field.Name = "TBL_CONTACT.FULLNAME") Then
+                                If Not (field.Name = "TBL_CONTACT.COMPANYNAME") And Not (field.Name = "TBL_CONTACT.FULLNAME") AndAlso Not HasFieldDescriptor(_Users, field.Name) Then
                                     _Users.FieldDescriptors.Add(field)
                                 End If
                             Next
@@ -395,6 +395,16 @@ Public Class frmSelectGroupCompany
             LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' True when a descriptor with the given name is already on the list.
+    ''' </summary>
+    Private Shared Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
+            If D.Name = Name Then Return True
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' A double-click adds every selected row, not just the one clicked.
