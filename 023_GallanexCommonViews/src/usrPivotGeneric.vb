@@ -452,6 +452,7 @@ Public Class usrPivotGeneric
                 'Save it
                 PivotSave(False)
             End If
+            f.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "PivotNew")
@@ -477,6 +478,7 @@ Public Class usrPivotGeneric
                 'Update preference to use this layout
                 Preferences.CurrentPivotLayoutFile(HostFramework, EntityName) = PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName) & "\" & f.txtLayoutName.Text & ".piv"
             End If
+            f.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "PivotSaveAs")

@@ -269,7 +269,7 @@ Public Class usrPivotGeneric
                     End Try
                 Next
                 ' Clamps a stale position, e.g. an old index 5 with 3 items selects index 2.
-                If index > Me.UiCommandManagerPivot.Commands(Me.mnuLayoutDropDown.Key).GetUIComboBox.Items.Count Then
+                If index >= Me.UiCommandManagerPivot.Commands(Me.mnuLayoutDropDown.Key).GetUIComboBox.Items.Count Then
                     Me.UiCommandManagerPivot.Commands(Me.mnuLayoutDropDown.Key).GetUIComboBox.SelectedIndex = Me.UiCommandManagerPivot.Commands(Me.mnuLayoutDropDown.Key).GetUIComboBox.Items.Count - 1
                 Else
                     Me.UiCommandManagerPivot.Commands(Me.mnuLayoutDropDown.Key).GetUIComboBox.SelectedIndex = index
@@ -353,13 +353,14 @@ Public Class usrPivotGeneric
         Try
             ' Saves the current layout before the current file can change.
             PivotSave(False)
-            Dim dialog As New frmNewFileName(Me.PreferencesEntity, PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName))
+            Using dialog As New frmNewFileName(Me.PreferencesEntity, PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName))
             dialog.txtLayoutName.Text = ""
             dialog.ShowDialog(HostApplication)
             ' Cancel or an empty name leaves the current file unchanged.
             If dialog.DialogResult = Windows.Forms.DialogResult.OK And dialog.txtLayoutName.Text <> "" Then
                 Preferences.CurrentPivotLayoutFile(HostFramework, EntityName) = PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName) & "\" & dialog.txtLayoutName.Text & ".piv"
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "PivotNew")
         End Try
@@ -369,13 +370,14 @@ Public Class usrPivotGeneric
             ' Saves the old layout first, then copies the grid to the new file and makes it
             ' current.
             PivotSave(False)
-            Dim dialog As New frmNewFileName(Me.PreferencesEntity, PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName))
+            Using dialog As New frmNewFileName(Me.PreferencesEntity, PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName))
             dialog.txtLayoutName.Text = ""
             dialog.ShowDialog(HostApplication)
             If dialog.DialogResult = Windows.Forms.DialogResult.OK And dialog.txtLayoutName.Text <> "" Then
                 PivotGridControl1.SaveLayoutToXml(PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName) & "\" & dialog.txtLayoutName.Text & ".piv", OptionsLayoutBase.FullLayout)
                 Preferences.CurrentPivotLayoutFile(HostFramework, EntityName) = PreferencesEntity.PreferenceFolderSharedPivotLayouts(HostFramework, EntityName) & "\" & dialog.txtLayoutName.Text & ".piv"
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "PivotSaveAs")
         End Try
