@@ -381,6 +381,7 @@ Partial Public Class usrViewGeneric
                                         opportunityList += IIf(opportunityList = String.Empty, "", " OR ") + "[OPPORTUNITY].[OPPORTUNITYID] = '" & opportunity.ID.ToString & "'"
                                     Next
 
+                                    If opportunityList = String.Empty Then opportunityList = "1 = 0"
                                     QueryCriteriaString = "( " & opportunityList & " )"
                                 End If
 
