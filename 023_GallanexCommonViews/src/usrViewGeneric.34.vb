@@ -362,7 +362,7 @@ Partial Public Class usrViewGeneric
                 If oColumn.ColumnName.StartsWith(TableName & " ") Then
                     If oColumn.DataType IsNot System.Type.GetType("System.Guid") And oColumn.DataType IsNot System.Type.GetType("System.DateTime") Then
 
-                        If dr1(oColumn.ColumnName) IsNot DBNull.Value And dr2(oColumn.ColumnName) IsNot DBNull.Value Then
+                        If dr2(oColumn.ColumnName) IsNot DBNull.Value Then
                             If dr1(oColumn.ColumnName).ToString = String.Empty Then
                                 If TypeOf (dr1(oColumn.ColumnName)) Is String Then
                                     dr1(oColumn.ColumnName) = dr2(oColumn.ColumnName).ToString

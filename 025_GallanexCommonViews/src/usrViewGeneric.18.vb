@@ -188,7 +188,7 @@ Partial Public Class usrViewGeneric
             For Each dc As DataColumn In dr1.Table.Columns
                 newvalue = ""
                 If dc.ColumnName.StartsWith(TableName & " ") AndAlso dc.DataType IsNot System.Type.GetType("System.Guid") And dc.DataType IsNot System.Type.GetType("System.DateTime") Then
-                    If dr1(dc.ColumnName) IsNot DBNull.Value And dr2(dc.ColumnName) IsNot DBNull.Value Then
+                    If dr2(dc.ColumnName) IsNot DBNull.Value Then
                         If dr1(dc.ColumnName).ToString = String.Empty Then
                             If TypeOf dr1(dc.ColumnName) Is String Then
                                 dr1(dc.ColumnName) = dr2(dc.ColumnName).ToString
