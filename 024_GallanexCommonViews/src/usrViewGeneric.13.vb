@@ -247,6 +247,7 @@ Partial Public Class usrViewGeneric
                                 EntityList = Nothing
                                 Me.usrGridExGeneric.GridEX.DataSource = Nothing
                                 SetMenuConditions()
+                                Cursor.Current = BeforeCursor
                                 Exit Sub
                             ElseIf GridEX_Custom1SelectedIsActive() And GridEX_Custom1SelectedCount() = 0 And HostFramework.IsLoggedOn = True Then
                                 'this to avoid the refresh of every entity when no entity is selected in either GroupXP, OppXP, CompXP or ContXP tab
@@ -255,6 +256,7 @@ Partial Public Class usrViewGeneric
                                 EntityList = Nothing
                                 Me.usrGridExGeneric.GridEX.DataSource = Nothing
                                 SetMenuConditions()
+                                Cursor.Current = BeforeCursor
                                 Exit Sub
                             End If
                         End If

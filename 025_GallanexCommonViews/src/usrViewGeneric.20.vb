@@ -172,6 +172,8 @@ Partial Public Class usrViewGeneric
 
                     RefreshFilterIndicator()
 
+                    Cursor.Current = csrWaitCursor
+
                     Exit Sub
 
                 Else
