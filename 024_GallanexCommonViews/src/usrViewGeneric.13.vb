@@ -365,10 +365,10 @@ Partial Public Class usrViewGeneric
                             End Select
                         Else
                             Try
-                                ' If the query fails, EntityList keeps its previous value.
+                                ' If the query fails, the outer handler logs it and the binding below is skipped.
                                 EntityList = EntityManager.GetCustomEntities(SortCriteriaACT, FilterCriteriaACT)
                             Catch ex As Exception
-                                Dim s As String = "" 'do nothing
+                                Throw
                             End Try
                         End If
                     End If

@@ -395,10 +395,9 @@ Partial Class usrViewGeneric
                             If Not HostApplication.ApplicationState.CurrentGroup Is Nothing Then
                                 EntityBindingSource.DataSource = HostApplication.ApplicationState.CurrentGroup.GetOpportunities()
                             End If
-                        ' In this case the null check is on CurrentGroup while the bound list is
-                        ' CurrentOpportunities.
+                        ' In this case the null check is on CurrentOpportunities, the bound list.
                         Case GallanexEnumorators.EntityTabMode.Opportunity
-                            If Not HostApplication.ApplicationState.CurrentGroup Is Nothing Then
+                            If Not HostApplication.ApplicationState.CurrentOpportunities Is Nothing Then
                                 EntityBindingSource.DataSource = HostApplication.ApplicationState.CurrentOpportunities
                             End If
                         Case Else
@@ -428,12 +427,12 @@ Partial Class usrViewGeneric
                                     If EntityList.Count = 0 Then EntityList = EntityManager.GetCustomSubEntities(HostApplication.ApplicationState.CurrentOpportunity, Nothing)
                             End Select
                         Else
-                            ' A failure here is swallowed. EntityList keeps its previous value,
-                            ' and that value is bound below.
+                            ' A failure here is passed to the outer handler, which logs it; the
+                            ' binding below is skipped.
                             Try
                                 EntityList = EntityManager.GetCustomEntities(EntitySortCriteria, FilterCriteriaACT)
                             Catch ex As Exception
-                                Dim x As String = ""
+                                Throw
                             End Try
                         End If
                         ' Bound even when EntityList is Nothing.
