@@ -392,7 +392,7 @@ Partial Public Class usrViewGeneric
 
             If Shouldprocedd = True Then
 
-                Dim oTrue As Boolean = False
+                Dim oTrue As Boolean = True
                 Cursor.Current = Cursors.WaitCursor
 
 
