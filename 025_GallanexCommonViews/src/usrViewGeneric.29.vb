@@ -76,10 +76,13 @@ Partial Public Class usrViewGeneric
             LogError.Write(ex, "usrGridExControl:PreferencesEntity")
         End Try
 
-        ' Expects an integer under a key such as "Entity.Activities.VirtualMode.Preference". This
-        ' line is outside every error handler, so a missing entity or a non-numeric value raises
-        ' to the caller.
-        VirtualModePreferenceSwitch = CInt(PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode.Preference"))
+        ' Expects an integer under a key such as "Entity.Activities.VirtualMode.Preference". A
+        ' missing entity or a non-numeric value is logged, and the switch keeps its earlier value.
+        Try
+            VirtualModePreferenceSwitch = CInt(PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & "." & "VirtualMode.Preference"))
+        Catch ex As Exception
+            LogError.Write(ex, "usrGridExControl:LoadPreferences:VirtualMode " & EntityName)
+        End Try
 
 
         Try
