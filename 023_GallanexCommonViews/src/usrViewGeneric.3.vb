@@ -545,6 +545,8 @@ Partial Public Class usrViewGeneric
 
             whereString = whereString.Replace("([" & EntityName.ToUpper & "].[Private] = 'YES') AND ", "PRIVATE ")
 
+            whereString = whereString.Replace("([" & EntityName.ToUpper & "].[Completed] != '1') AND ", "")
+            whereString = whereString.Replace(" AND ([" & EntityName.ToUpper & "].[Completed] != '1')", "")
             whereString = whereString.Replace("([" & EntityName.ToUpper & "].[Completed] != '1')", "")
             whereString = whereString.Replace("([" & EntityName.ToUpper & "].[Completed] = '1')", "COMPLETED  ")
             ' This prefix uses EntityName as cased, while the clauses above use the upper-cased

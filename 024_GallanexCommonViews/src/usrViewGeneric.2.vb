@@ -64,6 +64,8 @@ Partial Class usrViewGeneric
             vFilterText = vFilterText.Replace("([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Private] != 'YES')", "")
             ' A private-only filter is shown as the word PRIVATE instead of its SQL clause.
             vFilterText = vFilterText.Replace("([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Private] = 'YES') AND ", "PRIVATE ")
+            vFilterText = vFilterText.Replace("([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Completed] != '1') AND ", "")
+            vFilterText = vFilterText.Replace(" AND ([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Completed] != '1')", "")
             vFilterText = vFilterText.Replace("([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Completed] != '1')", "")
             vFilterText = vFilterText.Replace("([" & EntityManager.ManagedEntity.Name.ToUpper & "].[Completed] = '1')", "COMPLETED  ")
             Return vFilterText

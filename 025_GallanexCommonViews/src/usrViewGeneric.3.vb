@@ -233,6 +233,8 @@ Partial Public Class usrViewGeneric
             sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Private] != 'YES') AND ", "")
             sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Private] != 'YES')", "")
             sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Private] = 'YES') AND ", "PRIVATE ")
+            sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Completed] != '1') AND ", "")
+            sFilter = sFilter.Replace(" AND ([" & EntityName.ToUpper & "].[Completed] != '1')", "")
             sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Completed] != '1')", "")
             sFilter = sFilter.Replace("([" & EntityName.ToUpper & "].[Completed] = '1')", "COMPLETED  ")
             sFilter = sFilter.Replace("[" & EntityName & "].", "")
