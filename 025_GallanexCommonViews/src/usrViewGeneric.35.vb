@@ -917,8 +917,7 @@ Partial Public Class usrViewGeneric
                                             ' made larger.
                                             vList.CopyTo(vFilter)
 
-                                            Dim vStartTime As New ActivityFieldDescriptor(ActivityField.StartTime)
-                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vStartTime, System.ComponentModel.ListSortDirection.Ascending)
+                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vSortField, vSortDirection)
 
                                             ' Opportunities are searched over the full
                                             ' small-date-time range. Contacts and companies
@@ -941,8 +940,7 @@ Partial Public Class usrViewGeneric
 
                                             vList.CopyTo(vFilter)
 
-                                            Dim vStartTime As New ActivityFieldDescriptor(ActivityField.StartTime)
-                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vStartTime, System.ComponentModel.ListSortDirection.Ascending)
+                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vSortField, vSortDirection)
 
                                             ' The window is taken from today's date: activities
                                             ' more than a year away on either side are not shown
@@ -961,8 +959,7 @@ Partial Public Class usrViewGeneric
 
                                             vList.CopyTo(vFilter)
 
-                                            Dim vStartTime As New ActivityFieldDescriptor(ActivityField.StartTime)
-                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vStartTime, System.ComponentModel.ListSortDirection.Ascending)
+                                            Dim vActivitySort As New Act.Framework.Activities.ActivitySortCriteria(vSortField, vSortDirection)
 
                                             ' The same one-year window on each side of today
                                             ' applies to companies.
@@ -990,8 +987,9 @@ Partial Public Class usrViewGeneric
 
                                     End Select
                                     ' For the opportunity, contact and company loads, the sort
-                                    ' is start time ascending, so the first uncleared entry is
-                                    ' the earliest open activity in the window.
+                                    ' is the custom activity sort, start time ascending by
+                                    ' default, so the first uncleared entry is the first open
+                                    ' activity in the window in that order.
                                     If Not CurrentActivityList Is Nothing Then
                                         For Each vActivity As Activity In CurrentActivityList
                                             If Not vActivity.IsCleared Then
@@ -1421,7 +1419,7 @@ Partial Public Class usrViewGeneric
                                             ' Thirty-six is the length of a GUID in its
                                             ' hyphenated form. AndAlso keeps Length from being
                                             ' read on Nothing.
-                                            If Not xValue Is Nothing AndAlso xValue.length = 36 _
+                                            If Not xValue Is Nothing AndAlso TypeOf xValue Is String AndAlso xValue.length = 36 _
                                             AndAlso Gallanex.Common.Data.SQL.IsGUID(xValue) _
                                             AndAlso xx.Column.ColumnType = Janus.Windows.GridEX.ColumnType.Text Then
                                                 ' The lookups run in a fixed order: contact,
