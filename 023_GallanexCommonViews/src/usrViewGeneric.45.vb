@@ -278,6 +278,7 @@ Partial Public Class usrViewGeneric
             HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SubItemReassign")
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 
@@ -297,6 +298,7 @@ Partial Public Class usrViewGeneric
             HostFramework.Activities.ResumeNotification()
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SubItemReschedule")
+            HostFramework.Activities.ResumeNotification()
         End Try
     End Sub
 

@@ -173,9 +173,9 @@ Partial Public Class usrViewGeneric
                 ' when this preference is exactly TRUE.
                 If Preferences.GetValue("TaskList.RescheduleActivitiesWithKeys") = "TRUE" Then
 
-                    ' Return leaves the whole handler. With nothing selected, the Enter,
-                    ' clipboard, select and arrow handling further down is skipped as well.
-                    If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then Return
+                    ' Exit Try leaves only the shortcuts. With nothing selected, the Enter,
+                    ' clipboard, select and arrow handling further down still runs.
+                    If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then Exit Try
 
                     ' Alt must be the only modifier. Each digit works from both the top row and
                     ' the numeric keypad.
@@ -258,64 +258,94 @@ Partial Public Class usrViewGeneric
                             ' Activity notifications are suspended while the whole selection is
                             ' rescheduled and the list is refreshed. They are resumed afterwards.
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D2 Or e.KeyCode = System.Windows.Forms.Keys.NumPad2 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL2"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D3 Or e.KeyCode = System.Windows.Forms.Keys.NumPad3 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL3"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D4 Or e.KeyCode = System.Windows.Forms.Keys.NumPad4 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL4"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D5 Or e.KeyCode = System.Windows.Forms.Keys.NumPad5 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL5"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D6 Or e.KeyCode = System.Windows.Forms.Keys.NumPad6 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL6"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D7 Or e.KeyCode = System.Windows.Forms.Keys.NumPad7 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL7"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D8 Or e.KeyCode = System.Windows.Forms.Keys.NumPad8 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL8"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D9 Or e.KeyCode = System.Windows.Forms.Keys.NumPad9 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL9"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D0 Or e.KeyCode = System.Windows.Forms.Keys.NumPad0 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL0"))
                             HostFramework.Activities.SuspendNotification()
-                            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         End If
                     End If

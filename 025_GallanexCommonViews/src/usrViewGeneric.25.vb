@@ -425,9 +425,12 @@ Partial Public Class usrViewGeneric
             ' This uses the same suspend, refresh, resume order as SubItemChangeValues, and
             ' GetActivityListSelected(True) supplies the selected activities.
             HostFramework.Activities.SuspendNotification()
-            Classes.Activities.ReassignActivity(HostFramework, GetActivityListSelected(True))
-            RefreshList()
-            HostFramework.Activities.ResumeNotification()
+            Try
+                Classes.Activities.ReassignActivity(HostFramework, GetActivityListSelected(True))
+                RefreshList()
+            Finally
+                HostFramework.Activities.ResumeNotification()
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "SubItemReassign")
 
@@ -443,9 +446,12 @@ Partial Public Class usrViewGeneric
             ' The selected activities are rescheduled with notifications suspended until the list
             ' has been refreshed.
             HostFramework.Activities.SuspendNotification()
-            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True))
-            RefreshList()
-            HostFramework.Activities.ResumeNotification()
+            Try
+                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True))
+                RefreshList()
+            Finally
+                HostFramework.Activities.ResumeNotification()
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "SubItemReschedule")

@@ -26,10 +26,10 @@ Partial Public Class usrViewGeneric
                 ' including an empty one or a different case, leaves them off.
                 If Preferences.GetValue("TaskList.RescheduleActivitiesWithKeys") = "TRUE" Then
 
-                    ' This leaves the whole handler, not just the activity part. While the
-                    ' preference is on and no row is selected, Enter, copy, select-all and
-                    ' arrow navigation do nothing either.
-                    If usrGridExGeneric.GridEX.SelectedItems.Count() = 0 Then Exit Sub
+                    ' This leaves only the activity part. While the preference is on and no
+                    ' row is selected, Enter, copy, select-all and arrow navigation below
+                    ' still run.
+                    If usrGridExGeneric.GridEX.SelectedItems.Count() = 0 Then Exit Try
 
 
                     '-----------------------------------------------------------------
@@ -127,98 +127,128 @@ Partial Public Class usrViewGeneric
                             ' RefreshList, so the refresh runs before any notification
                             ' arrives.
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D2 Or e.KeyCode = Keys.NumPad2 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL2"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D3 Or e.KeyCode = Keys.NumPad3 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL3"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D4 Or e.KeyCode = Keys.NumPad4 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL4"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D5 Or e.KeyCode = Keys.NumPad5 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL5"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D6 Or e.KeyCode = Keys.NumPad6 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL6"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D7 Or e.KeyCode = Keys.NumPad7 Then
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL7"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D8 Or e.KeyCode = Keys.NumPad8 Then
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL8"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D9 Or e.KeyCode = Keys.NumPad9 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL9"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         ElseIf e.KeyCode = Keys.D0 Or e.KeyCode = Keys.NumPad0 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL0"))
 
                             HostFramework.Activities.SuspendNotification()
-                            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                            RefreshList()
-                            HostFramework.Activities.ResumeNotification()
+                            Try
+                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
+                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+                                RefreshList()
+                            Finally
+                                HostFramework.Activities.ResumeNotification()
+                            End Try
 
                         End If
 
