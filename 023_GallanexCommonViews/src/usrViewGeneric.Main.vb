@@ -144,6 +144,7 @@ Partial Public Class usrViewGeneric
             If EntityTabMode = GallanexEnumorators.EntityTabMode.all Then
                 Dim oimportImpact As New Gallanex.Common.ImportEngine.frmImporter(HostFramework, Preferences)
                 oimportImpact.ShowDialog(HostApplication)
+                oimportImpact.Dispose()
                 RefreshList()
             Else
                 If MessageBox.Show("This will import " & Gallanex.Common.Utilities.Strings.ProperCase(EntityName.ToString) _
@@ -160,8 +161,10 @@ Partial Public Class usrViewGeneric
                     If (ofdExcelFile.ShowDialog() = DialogResult.OK) Then
                         Dim ofrmImporter As New ImportEngine.frmImportFromEntity(HostApplication, HostFramework, EntityManager, EntityTabMode, ofdExcelFile.FileName, Preferences, PreferencesEntity)
                         ofrmImporter.ShowDialog()
+                        ofrmImporter.Dispose()
                         RefreshList()
                     End If
+                    ofdExcelFile.Dispose()
                 End If
             End If
 

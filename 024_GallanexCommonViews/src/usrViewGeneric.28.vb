@@ -374,7 +374,7 @@ Partial Public Class usrViewGeneric
                     'user wanted to stay on the current row...
                     If selectedRow <> Me.usrGridExGeneric.GridEX.Row() Then
                         'reselect row after refresh if in range
-                        If selectedRow <= Me.usrGridExGeneric.GridEX.RowCount() Then
+                        If selectedRow < Me.usrGridExGeneric.GridEX.RowCount() Then
                             ' Assigning a position the grid rejects throws. The exception is
                             ' dropped so the refresh still completes.
                             Try

@@ -79,7 +79,7 @@ Partial Public Class usrViewGeneric
             ' With no current row, this jumps straight to row 0 and skips EnsureVisible and
             ' SetMenuConditions.
             If Me.usrGridExGeneric.GridEX.Row < 0 Then
-                If Me.usrGridExGeneric.GridEX.RowCount > -1 Then
+                If Me.usrGridExGeneric.GridEX.RowCount > 0 Then
                     Me.usrGridExGeneric.GridEX.Row = 0
                 End If
             Else

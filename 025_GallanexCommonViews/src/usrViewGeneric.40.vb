@@ -212,7 +212,7 @@ Partial Public Class usrViewGeneric
                 RefreshList()
                 ' VB reads this as (c1 = Row) = False, so it means "the refresh moved the current
                 ' row". The old index is put back only in that case.
-                If c1 = usrGridExGeneric.GridEX.Row = False AndAlso c1 <= usrGridExGeneric.GridEX.RowCount Then
+                If c1 = usrGridExGeneric.GridEX.Row = False AndAlso c1 < usrGridExGeneric.GridEX.RowCount Then
                     Try
                         If usrGridExGeneric.GridEX.RowCount >= c1 And c1 > -1 And usrGridExGeneric.GridEX.RowCount > 0 Then
                             usrGridExGeneric.GridEX.Row = c1
@@ -341,7 +341,7 @@ Partial Public Class usrViewGeneric
             SubItemSave(EntityBindingSource, New EventArgs())
             ' With no current row, Next goes to the first row instead of moving by one.
             If usrGridExGeneric.GridEX.Row < 0 Then
-                If usrGridExGeneric.GridEX.RowCount > -1 Then usrGridExGeneric.GridEX.Row = 0
+                If usrGridExGeneric.GridEX.RowCount > 0 Then usrGridExGeneric.GridEX.Row = 0
             Else
                 ' Stops on the last row. For example, with RowCount 5 and Row 4, 5 > 5 is false,
                 ' so the row stays at 4.
@@ -427,10 +427,12 @@ Partial Public Class usrViewGeneric
                 If ldgod.ShowDialog() = DialogResult.OK Then
                     Dim frm As New Gallanex.Common.ImportEngine.frmImportFromEntity(HostApplication, HostFramework, EntityManager, EntityTabMode, ldgod.FileName, Preferences, PreferencesEntity)
                     frm.ShowDialog()
+                    frm.Dispose()
                     ' The list is refreshed once the import form closes, whatever its result.
                     RefreshList()
 
                 End If
+                ldgod.Dispose()
 
             End If
 
