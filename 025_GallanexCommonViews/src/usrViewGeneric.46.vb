@@ -51,7 +51,7 @@ Partial Public Class usrViewGeneric
         Try
             ' SelectionChanged is detached while the filters are reset, so setting
             ' GridEX_DateRange.Row to 0 below does not run the date-range handler partway through
-            ' this reset. It is attached again only at the end of the Try block.
+            ' this reset. It is attached again in the Finally block.
             RemoveHandler GridEX_DateRange.SelectionChanged, AddressOf GridEX_DateRange_SelectionChanged
 
             ' this should remove all the filtering
@@ -97,10 +97,10 @@ Partial Public Class usrViewGeneric
                     RefreshList()
             End Select
 
-            AddHandler GridEX_DateRange.SelectionChanged, AddressOf GridEX_DateRange_SelectionChanged
-
         Catch ex As Exception
             LogError.Write(ex, "LookupAll")
+        Finally
+            AddHandler GridEX_DateRange.SelectionChanged, AddressOf GridEX_DateRange_SelectionChanged
         End Try
 
     End Sub
