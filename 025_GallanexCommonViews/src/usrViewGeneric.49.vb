@@ -415,7 +415,7 @@ Partial Public Class usrViewGeneric
             End If
 
 
-            If UiCommandManager1.Commands(mnuLayoutDropDown.Key).GetUIComboBox IsNot Nothing Then
+            If UiCommandManager1.Commands(mnuACT_DateRange.Key).GetUIComboBox IsNot Nothing Then
                 AddHandler UiCommandManager1.Commands(Me.mnuACT_DateRange.Key).GetUIComboBox.SelectedIndexChanged, AddressOf Me.mnuACT_DateRangeDropDown_SelectedIndexChanged
             End If
         Catch ex As Exception
