@@ -240,8 +240,9 @@ Partial Public Class usrViewGeneric
                         'Add arguements
                         For Each serie As DevExpress.XtraCharts.Series In Me.usrChartGeneric.ChartControl1.Series
                             If serie.ArgumentDataMember <> String.Empty Then
-                                Dim strChartSelect As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, serie.ArgumentDataMember, , , EntityManager) + " AS [" + serie.ArgumentDataMember + "]"
-                                If strChartSelect IsNot String.Empty Then
+                                Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, serie.ArgumentDataMember, , , EntityManager)
+                                Dim strChartSelect As String = ConvertedMember + " AS [" + serie.ArgumentDataMember + "]"
+                                If ConvertedMember <> String.Empty Then
                                     If Not strSelect.ToUpper.Contains(strChartSelect.ToUpper) Then
                                         ' Chart members are kept only when their converted
                                         ' expression mentions the upper-cased TableName.
@@ -254,8 +255,9 @@ Partial Public Class usrViewGeneric
                             Dim str As String
                             For Each str In CType(serie, DevExpress.XtraCharts.SeriesBase).ValueDataMembers
                                 If str <> String.Empty Then
-                                    Dim strChartSelect As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, str, , , EntityManager) + " AS [" + str + "]"
-                                    If strChartSelect IsNot String.Empty Then
+                                    Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, str, , , EntityManager)
+                                    Dim strChartSelect As String = ConvertedMember + " AS [" + str + "]"
+                                    If ConvertedMember <> String.Empty Then
                                         If Not strSelect.ToUpper.Contains(strChartSelect.ToUpper) Then
 
                                             If strChartSelect.ToString.ToUpper.Contains(TableName) Then
@@ -273,8 +275,9 @@ Partial Public Class usrViewGeneric
                         'Add arguements
                         For Each field As PivotGridField In Me.usrPivotGeneric.PivotGridControl1.Fields
                             If field.FieldName <> String.Empty Then
-                                Dim strPivotSelect As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, field.FieldName, , , EntityManager) + " AS [" + field.FieldName + "]"
-                                If strPivotSelect IsNot String.Empty Then
+                                Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CustomEntityTable, EntityName, field.FieldName, , , EntityManager)
+                                Dim strPivotSelect As String = ConvertedMember + " AS [" + field.FieldName + "]"
+                                If ConvertedMember <> String.Empty Then
                                     ' Unlike chart members, pivot fields are not filtered by
                                     ' TableName.
                                     If Not strSelect.ToUpper.Contains(strPivotSelect.ToUpper) Then

@@ -193,12 +193,13 @@ Partial Public Class usrViewGeneric
                                             strAlias = CType(criteria.Property, ContactFieldDescriptor).Alias
                                         End If
                                         Dim strField As String = String.Empty
+                                        Dim strFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "CONTACT " & strAlias, CType(criteria.Property, ContactFieldDescriptor), False, EntityManager)
                                         If isGroupby Then
-                                            strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "CONTACT " & strAlias, CType(criteria.Property, ContactFieldDescriptor), False, EntityManager) & " "
+                                            strField = strFieldExpr & " "
                                         Else
-                                            strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "CONTACT " & strAlias, CType(criteria.Property, ContactFieldDescriptor), False, EntityManager) & " AS [CONTACT " & strAlias & "]"
+                                            strField = strFieldExpr & " AS [CONTACT " & strAlias & "]"
                                         End If
-                                        If strField IsNot String.Empty Then
+                                        If strFieldExpr <> String.Empty Then
                                             ' The duplicate check is a case-insensitive substring
                                             ' match on the whole list. A field whose text already
                                             ' occurs anywhere in it, aliased or not, is not added
@@ -223,12 +224,13 @@ Partial Public Class usrViewGeneric
                                                 strAlias = CType(criteria.Property, CompanyFieldDescriptor).Alias
                                             End If
                                             Dim strField As String = String.Empty
+                                            Dim strFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "COMPANY " & strAlias, CType(criteria.Property, CompanyFieldDescriptor), False, EntityManager)
                                             If isGroupby Then
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "COMPANY " & strAlias, CType(criteria.Property, CompanyFieldDescriptor), False, EntityManager) & " "
+                                                strField = strFieldExpr & " "
                                             Else
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "COMPANY " & strAlias, CType(criteria.Property, CompanyFieldDescriptor), False, EntityManager) & " AS [COMPANY " & strAlias & "]"
+                                                strField = strFieldExpr & " AS [COMPANY " & strAlias & "]"
                                             End If
-                                            If strField IsNot String.Empty Then
+                                            If strFieldExpr <> String.Empty Then
                                                 If Not strSQL.ToUpper().Contains(strField.ToUpper()) Then strSQL = strSQL & "," & strField
                                             End If
                                         End If
@@ -248,12 +250,13 @@ Partial Public Class usrViewGeneric
                                                 strAlias = CType(criteria.Property, GroupFieldDescriptor).Alias
                                             End If
                                             Dim strField As String = String.Empty
+                                            Dim strFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "GROUP " & strAlias, CType(criteria.Property, GroupFieldDescriptor), False, EntityManager)
                                             If isGroupby Then
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "GROUP " & strAlias, CType(criteria.Property, GroupFieldDescriptor), False, EntityManager) & " "
+                                                strField = strFieldExpr & " "
                                             Else
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "GROUP " & strAlias, CType(criteria.Property, GroupFieldDescriptor), False, EntityManager) & " AS [GROUP " & strAlias & "]"
+                                                strField = strFieldExpr & " AS [GROUP " & strAlias & "]"
                                             End If
-                                            If strField IsNot String.Empty Then
+                                            If strFieldExpr <> String.Empty Then
                                                 If Not strSQL.ToUpper().Contains(strField.ToUpper()) Then strSQL = strSQL & "," & strField
                                             End If
                                         End If
@@ -275,12 +278,13 @@ Partial Public Class usrViewGeneric
                                                 strAlias = CType(criteria.Property, MutableEntityFieldDescriptor).Alias
                                             End If
                                             Dim strField As String = String.Empty
+                                            Dim strFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "OPPORTUNITY " & strAlias, CType(criteria.Property, MutableEntityFieldDescriptor), False, EntityManager)
                                             If isGroupby Then
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "OPPORTUNITY " & strAlias, CType(criteria.Property, MutableEntityFieldDescriptor), False, EntityManager) & " "
+                                                strField = strFieldExpr & " "
                                             Else
-                                                strField = Data.SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "OPPORTUNITY " & strAlias, CType(criteria.Property, MutableEntityFieldDescriptor), False, EntityManager) & " AS [OPPORTUNITY " & strAlias & "]"
+                                                strField = strFieldExpr & " AS [OPPORTUNITY " & strAlias & "]"
                                             End If
-                                            If strField IsNot String.Empty Then
+                                            If strFieldExpr <> String.Empty Then
                                                 If Not strSQL.ToUpper().Contains(strField.ToUpper()) Then strSQL = strSQL & "," & strField
                                             End If
                                         End If
@@ -300,12 +304,13 @@ Partial Public Class usrViewGeneric
                             If chartSeries.ArgumentDataMember.ToString().ToUpper() <> "ACTIVITY Start_Date_Time".ToUpper() Then
                                 If chartSeries.ArgumentDataMember <> String.Empty Then
                                     Dim strArgumentField As String = String.Empty
+                                    Dim strArgumentFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, chartSeries.ArgumentDataMember, Nothing, False, EntityManager)
                                     If isGroupby Then
-                                        strArgumentField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, chartSeries.ArgumentDataMember, Nothing, False, EntityManager) & " "
+                                        strArgumentField = strArgumentFieldExpr & " "
                                     Else
-                                        strArgumentField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, chartSeries.ArgumentDataMember, Nothing, False, EntityManager) & " AS [" & chartSeries.ArgumentDataMember & "]"
+                                        strArgumentField = strArgumentFieldExpr & " AS [" & chartSeries.ArgumentDataMember & "]"
                                     End If
-                                    If strArgumentField IsNot String.Empty Then
+                                    If strArgumentFieldExpr <> String.Empty Then
                                         If Not strSQL.ToUpper().Contains(strArgumentField.ToUpper()) Then strSQL = strSQL & "," & strArgumentField
                                     End If
                                 End If
@@ -317,12 +322,13 @@ Partial Public Class usrViewGeneric
                         For Each filter As DataFilter In chartSeries.DataFilters
                             If filter.ColumnName <> String.Empty Then
                                 Dim strFilterField As String = String.Empty
+                                Dim strFilterFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, filter.ColumnName, Nothing, False, EntityManager)
                                 If isGroupby Then
-                                    strFilterField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, filter.ColumnName, Nothing, False, EntityManager) & " "
+                                    strFilterField = strFilterFieldExpr & " "
                                 Else
-                                    strFilterField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, filter.ColumnName, Nothing, False, EntityManager) & " AS [" & filter.ColumnName & "]"
+                                    strFilterField = strFilterFieldExpr & " AS [" & filter.ColumnName & "]"
                                 End If
-                                If strFilterField IsNot String.Empty Then
+                                If strFilterFieldExpr <> String.Empty Then
                                     If Not strSQL.ToUpper().Contains(strFilterField.ToUpper()) Then strSQL = strSQL & "," & strFilterField
                                 End If
                             End If
@@ -332,12 +338,13 @@ Partial Public Class usrViewGeneric
                             If strValueMember <> String.Empty Then
                                 If strValueMember.ToUpper() <> "ACTIVITY Start_Date_Time".ToUpper() Then
                                     Dim strValueField As String = String.Empty
+                                    Dim strValueFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strValueMember, Nothing, False, EntityManager)
                                     If isGroupby Then
-                                        strValueField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strValueMember, Nothing, False, EntityManager) & " "
+                                        strValueField = strValueFieldExpr & " "
                                     Else
-                                        strValueField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strValueMember, Nothing, False, EntityManager) & " AS [" & strValueMember & "]"
+                                        strValueField = strValueFieldExpr & " AS [" & strValueMember & "]"
                                     End If
-                                    If strValueField IsNot String.Empty Then
+                                    If strValueFieldExpr <> String.Empty Then
                                         If Not strSQL.ToUpper().Contains(strValueField.ToUpper()) Then strSQL = strSQL & "," & strValueField
                                     End If
                                 End If
@@ -356,12 +363,13 @@ Partial Public Class usrViewGeneric
                                     Dim strSummaryMember As String = chartSeries.SummaryFunction.Substring(chartSeries.SummaryFunction.IndexOf("[") + 1, chartSeries.SummaryFunction.IndexOf("]") - chartSeries.SummaryFunction.IndexOf("[") - 1)
                                     If strSummaryMember.ToUpper() <> "ACTIVITY Start_Date_Time".ToUpper() Then
                                         Dim strSummaryField As String = String.Empty
+                                        Dim strSummaryFieldExpr As String = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strSummaryMember, Nothing, False, EntityManager)
                                         If isGroupby Then
-                                            strSummaryField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strSummaryMember, Nothing, False, EntityManager) & " "
+                                            strSummaryField = strSummaryFieldExpr & " "
                                         Else
-                                            strSummaryField = Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.CUSTOMTABLE, EntityName, strSummaryMember, Nothing, False, EntityManager) & " AS [" & strSummaryMember & "]"
+                                            strSummaryField = strSummaryFieldExpr & " AS [" & strSummaryMember & "]"
                                         End If
-                                        If strSummaryField IsNot String.Empty Then
+                                        If strSummaryFieldExpr <> String.Empty Then
                                             If Not strSQL.ToUpper().Contains(strSummaryField.ToUpper()) Then strSQL = strSQL & "," & strSummaryField
                                         End If
                                     End If

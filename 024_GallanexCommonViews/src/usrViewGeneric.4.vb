@@ -94,7 +94,8 @@ Partial Public Class usrViewGeneric
                                     'Specify Primary Key AS [Entity Name]+[Entity NAME]ID]
                                     'NOTE:::::::: EntityName vs HostTableName... the EntityName is Generic, need to have specific that is table related..EX Contact vs. Contact_Contact
 
-                                    SelectString += "," & ConvertDataMemberForOLEDB2("CONTACT " & ContactDisplayName, CType(CurrentSortCriteria.Property, ContactFieldDescriptor), False) & " AS [CONTACT " & ContactDisplayName & "]"
+                                    Dim SortValue As String = ConvertDataMemberForOLEDB2("CONTACT " & ContactDisplayName, CType(CurrentSortCriteria.Property, ContactFieldDescriptor), False)
+                                    If SortValue <> String.Empty Then SelectString += "," & SortValue & " AS [CONTACT " & ContactDisplayName & "]"
                                 Next
                             End If
 
@@ -111,7 +112,8 @@ Partial Public Class usrViewGeneric
                                     'Specify Primary Key AS [Entity Name]+[Entity NAME]ID]
                                     'NOTE:::::::: EntityName vs HostTableName... the EntityName is Generic, need to have specific that is table related..EX Contact vs. Contact_Contact
 
-                                    SelectString += "," & ConvertDataMemberForOLEDB2("COMPANY " & CompanyDisplayName, CType(CurrentSortCriteria.Property, CompanyFieldDescriptor), False) & " AS [COMPANY " & CompanyDisplayName & "]"
+                                    Dim SortValue As String = ConvertDataMemberForOLEDB2("COMPANY " & CompanyDisplayName, CType(CurrentSortCriteria.Property, CompanyFieldDescriptor), False)
+                                    If SortValue <> String.Empty Then SelectString += "," & SortValue & " AS [COMPANY " & CompanyDisplayName & "]"
                                 Next
                             End If
 
@@ -128,7 +130,8 @@ Partial Public Class usrViewGeneric
                                     'Specify Primary Key AS [Entity Name]+[Entity NAME]ID]
                                     'NOTE:::::::: EntityName vs HostTableName... the EntityName is Generic, need to have specific that is table related..EX Contact vs. Contact_Contact
 
-                                    SelectString += "," & ConvertDataMemberForOLEDB2("GROUP " & GroupDisplayName, CType(CurrentSortCriteria.Property, GroupFieldDescriptor), False) & " AS [GROUP " & GroupDisplayName & "]"
+                                    Dim SortValue As String = ConvertDataMemberForOLEDB2("GROUP " & GroupDisplayName, CType(CurrentSortCriteria.Property, GroupFieldDescriptor), False)
+                                    If SortValue <> String.Empty Then SelectString += "," & SortValue & " AS [GROUP " & GroupDisplayName & "]"
                                 Next
                             End If
 
@@ -145,7 +148,8 @@ Partial Public Class usrViewGeneric
                                     'Specify Primary Key AS [Entity Name]+[Entity NAME]ID]
                                     'NOTE:::::::: EntityName vs HostTableName... the EntityName is Generic, need to have specific that is table related..EX Contact vs. Contact_Contact
 
-                                    SelectString += "," & ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpportunityDisplayName, CType(CurrentSortCriteria.Property, MutableEntityFieldDescriptor), False) & " AS [OPPORTUNITY " & OpportunityDisplayName & "]"
+                                    Dim SortValue As String = ConvertDataMemberForOLEDB2("OPPORTUNITY " & OpportunityDisplayName, CType(CurrentSortCriteria.Property, MutableEntityFieldDescriptor), False)
+                                    If SortValue <> String.Empty Then SelectString += "," & SortValue & " AS [OPPORTUNITY " & OpportunityDisplayName & "]"
                                 Next
                             End If
 #End Region

@@ -373,8 +373,9 @@ Partial Public Class usrViewGeneric
                             ' Chart and pivot fields are converted with an Undefined host table
                             ' and no column tag, unlike grid columns, which pass HostTableName and
                             ' the tag.
-                            Dim strArgumentDataMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objSerie.ArgumentDataMember, Nothing, False, Me.EntityManager) & " AS [" & objSerie.ArgumentDataMember & "]"
-                            If Not strArgumentDataMember Is String.Empty Then
+                            Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objSerie.ArgumentDataMember, Nothing, False, Me.EntityManager)
+                            Dim strArgumentDataMember As String = ConvertedMember & " AS [" & objSerie.ArgumentDataMember & "]"
+                            If ConvertedMember <> String.Empty Then
                                 ' The duplicate check is a case-insensitive substring search over
                                 ' the whole list built so far, so an expression that already
                                 ' appears inside a longer entry is not added again.
@@ -387,8 +388,9 @@ Partial Public Class usrViewGeneric
                         End If
                         For Each objValueDataMember As String In CType(objSerie, Global.DevExpress.XtraCharts.SeriesBase).ValueDataMembers
                             If Not objValueDataMember = String.Empty Then
-                                Dim stValueDataMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objValueDataMember, Nothing, False, Me.EntityManager) & " AS [" & objValueDataMember & "]"
-                                If Not stValueDataMember Is String.Empty Then
+                                Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objValueDataMember, Nothing, False, Me.EntityManager)
+                                Dim stValueDataMember As String = ConvertedMember & " AS [" & objValueDataMember & "]"
+                                If ConvertedMember <> String.Empty Then
                                     If Not strString.ToUpper.Contains(stValueDataMember.ToUpper) Then
                                         strString = strString & "," & stValueDataMember
                                     End If
@@ -403,8 +405,9 @@ Partial Public Class usrViewGeneric
                     ' pivot control is visible.
                     For Each objValue As Global.DevExpress.XtraPivotGrid.PivotGridField In Me.usrPivotGeneric.PivotGridControl1.Fields
                         If Not objValue.FieldName = String.Empty Then
-                            Dim stValueDataMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objValue.FieldName, Nothing, False, Me.EntityManager) & " AS [" & objValue.FieldName & "]"
-                            If Not stValueDataMember Is String.Empty Then
+                            Dim ConvertedMember As String = SQL.ConvertDataMemberForOLEDB2(ACTTableName.Undefined, EntityName, objValue.FieldName, Nothing, False, Me.EntityManager)
+                            Dim stValueDataMember As String = ConvertedMember & " AS [" & objValue.FieldName & "]"
+                            If ConvertedMember <> String.Empty Then
                                 If Not strString.ToUpper.Contains(stValueDataMember.ToUpper) Then
                                     strString = strString & "," & stValueDataMember
                                 End If

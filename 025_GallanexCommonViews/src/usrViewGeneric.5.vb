@@ -197,13 +197,14 @@ Partial Public Class usrViewGeneric
 									End If
 
 									Dim SortField As String = String.Empty
+									Dim SortMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "CONTACT " & FieldName, CType(sc.Property, ContactFieldDescriptor), False, EntityManager)
 									If isGroupby = True Then
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "CONTACT " & FieldName, CType(sc.Property, ContactFieldDescriptor), False, EntityManager) & " ")
+										SortField = (SortMember & " ")
 									Else
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "CONTACT " & FieldName, CType(sc.Property, ContactFieldDescriptor), False, EntityManager) & " AS [CONTACT " & FieldName & "]")
+										SortField = (SortMember & " AS [CONTACT " & FieldName & "]")
 									End If
 
-									If SortField IsNot String.Empty Then
+									If SortMember <> String.Empty Then
 										' The duplicate test is a case-insensitive substring
 										' search over the whole text built so far, so a field
 										' is skipped whenever its converted text already
@@ -230,12 +231,13 @@ Partial Public Class usrViewGeneric
 									End If
 
 									Dim SortField As String = String.Empty
+									Dim SortMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "COMPANY " & FieldName, CType(sc.Property, CompanyFieldDescriptor), False, EntityManager)
 									If isGroupby = True Then
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "COMPANY " & FieldName, CType(sc.Property, CompanyFieldDescriptor), False, EntityManager) & " ")
+										SortField = (SortMember & " ")
 									Else
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "COMPANY " & FieldName, CType(sc.Property, CompanyFieldDescriptor), False, EntityManager) & " AS [COMPANY " & FieldName & "]")
+										SortField = (SortMember & " AS [COMPANY " & FieldName & "]")
 									End If
-									If SortField IsNot String.Empty Then
+									If SortMember <> String.Empty Then
 										If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SortField.ToUpper) Then
 											SQLSelectGroupByStringfromGridEx &= "," & SortField
 										End If
@@ -255,12 +257,13 @@ Partial Public Class usrViewGeneric
 									End If
 
 									Dim SortField As String = String.Empty
+									Dim SortMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "GROUP " & FieldName, CType(sc.Property, GroupFieldDescriptor), False, EntityManager)
 									If isGroupby = True Then
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "GROUP " & FieldName, CType(sc.Property, GroupFieldDescriptor), False, EntityManager) & " ")
+										SortField = (SortMember & " ")
 									Else
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "GROUP " & FieldName, CType(sc.Property, GroupFieldDescriptor), False, EntityManager) & " AS [GROUP " & FieldName & "]")
+										SortField = (SortMember & " AS [GROUP " & FieldName & "]")
 									End If
-									If SortField IsNot String.Empty Then
+									If SortMember <> String.Empty Then
 										If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SortField.ToUpper) Then
 											SQLSelectGroupByStringfromGridEx &= "," & SortField
 										End If
@@ -282,12 +285,13 @@ Partial Public Class usrViewGeneric
 									End If
 
 									Dim SortField As String = String.Empty
+									Dim SortMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "OPPORTUNITY " & FieldName, CType(sc.Property, MutableEntityFieldDescriptor), False, EntityManager)
 									If isGroupby = True Then
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "OPPORTUNITY " & FieldName, CType(sc.Property, MutableEntityFieldDescriptor), False, EntityManager) & " ")
+										SortField = (SortMember & " ")
 									Else
-										SortField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(Me.HostTableName, Me.EntityName, "OPPORTUNITY " & FieldName, CType(sc.Property, MutableEntityFieldDescriptor), False, EntityManager) & " AS [OPPORTUNITY " & FieldName & "]")
+										SortField = (SortMember & " AS [OPPORTUNITY " & FieldName & "]")
 									End If
-									If SortField IsNot String.Empty Then
+									If SortMember <> String.Empty Then
 										If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SortField.ToUpper) Then
 											SQLSelectGroupByStringfromGridEx &= "," & SortField
 										End If
@@ -309,13 +313,14 @@ Partial Public Class usrViewGeneric
 							If chartSerie.ArgumentDataMember.ToString.ToUpper <> "ACTIVITY Start_Date_Time".ToUpper AndAlso chartSerie.ArgumentDataMember <> String.Empty Then
 								Dim SQLField As String = String.Empty
 
+								Dim ArgumentMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, chartSerie.ArgumentDataMember, Nothing, False, EntityManager)
 								If isGroupby = True Then
-									SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, chartSerie.ArgumentDataMember, Nothing, False, EntityManager) & " ")
+									SQLField = (ArgumentMember & " ")
 								Else
-									SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, chartSerie.ArgumentDataMember, Nothing, False, EntityManager) & " AS [" & chartSerie.ArgumentDataMember & "]")
+									SQLField = (ArgumentMember & " AS [" & chartSerie.ArgumentDataMember & "]")
 								End If
 
-								If SQLField IsNot String.Empty Then
+								If ArgumentMember <> String.Empty Then
 									If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SQLField.ToUpper) Then
 										SQLSelectGroupByStringfromGridEx &= "," & SQLField
 									End If
@@ -330,12 +335,13 @@ Partial Public Class usrViewGeneric
 
 								Dim SQLField As String = String.Empty
 
+								Dim ValueMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, s, Nothing, False, EntityManager)
 								If isGroupby = True Then
-									SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, s, Nothing, False, EntityManager) & " ")
+									SQLField = (ValueMember & " ")
 								Else
-									SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, s, Nothing, False, EntityManager) & " AS [" & s & "]")
+									SQLField = (ValueMember & " AS [" & s & "]")
 								End If
-								If SQLField IsNot String.Empty Then
+								If ValueMember <> String.Empty Then
 									If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SQLField.ToUpper) Then
 										SQLSelectGroupByStringfromGridEx &= "," & SQLField
 									End If
@@ -357,13 +363,14 @@ Partial Public Class usrViewGeneric
 
 									Dim SQLField As String = String.Empty
 
+									Dim SummaryMember As String = Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, CountNumericExpression, Nothing, False, EntityManager)
 									If isGroupby = True Then
-										SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, CountNumericExpression, Nothing, False, EntityManager) & " ")
+										SQLField = (SummaryMember & " ")
 									Else
-										SQLField = (Gallanex.Common.Data.SQL.ConvertDataMemberForOLEDB2(ACTData.ACTTableName.Activity, Me.EntityName, CountNumericExpression, Nothing, False, EntityManager) & " AS [" & CountNumericExpression & "]")
+										SQLField = (SummaryMember & " AS [" & CountNumericExpression & "]")
 									End If
 
-									If SQLField IsNot String.Empty Then
+									If SummaryMember <> String.Empty Then
 										If Not SQLSelectGroupByStringfromGridEx.ToUpper.Contains(SQLField.ToUpper) Then
 											SQLSelectGroupByStringfromGridEx &= "," & SQLField
 										End If
