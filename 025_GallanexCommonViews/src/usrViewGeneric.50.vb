@@ -95,7 +95,7 @@ Partial Public Class usrViewGeneric
 
 			Dim _MyCurrentArea As Janus.Windows.GridEX.GridArea = GridEX_AvailUsers.HitTest(e.X, e.Y)
 			Select Case _MyCurrentArea
-				Case Janus.Windows.GridEX.GridArea.RecordSelector Or Janus.Windows.GridEX.GridArea.TotalRow
+				Case Janus.Windows.GridEX.GridArea.RecordSelector, Janus.Windows.GridEX.GridArea.TotalRow
 					Exit Sub
 				Case Janus.Windows.GridEX.GridArea.ColumnHeader
 					Exit Sub
@@ -317,7 +317,7 @@ Partial Public Class usrViewGeneric
 
 			Dim _MyCurrentArea As Janus.Windows.GridEX.GridArea = GridEX_Custom1.HitTest(e.X, e.Y)
 			Select Case _MyCurrentArea
-				Case Janus.Windows.GridEX.GridArea.RecordSelector Or Janus.Windows.GridEX.GridArea.TotalRow
+				Case Janus.Windows.GridEX.GridArea.RecordSelector, Janus.Windows.GridEX.GridArea.TotalRow
 					Exit Sub
 				Case Janus.Windows.GridEX.GridArea.ColumnHeader
 					Exit Sub
@@ -485,7 +485,7 @@ Partial Public Class usrViewGeneric
 
 			Dim _MyCurrentArea As Janus.Windows.GridEX.GridArea = GridEX_Custom2.HitTest(e.X, e.Y)
 			Select Case _MyCurrentArea
-				Case Janus.Windows.GridEX.GridArea.RecordSelector Or Janus.Windows.GridEX.GridArea.TotalRow
+				Case Janus.Windows.GridEX.GridArea.RecordSelector, Janus.Windows.GridEX.GridArea.TotalRow
 					Exit Sub
 				Case Janus.Windows.GridEX.GridArea.ColumnHeader
 					Exit Sub
