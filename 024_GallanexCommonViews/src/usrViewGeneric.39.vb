@@ -39,6 +39,7 @@ Partial Public Class usrViewGeneric
     Inherits System.Windows.Forms.UserControl
 
 #Region " Form Level objects "
+    Private LayoutDefaultBuilding As Boolean
 
 #End Region
 
@@ -653,7 +654,7 @@ Partial Public Class usrViewGeneric
                 If Me.usrGridExGeneric.GridEX.RootTable.SortKeys.Count = 1 Then
                     CurrentGridEXColumn = Me.usrGridExGeneric.GridEX.RootTable.SortKeys.Item(0).Column
                 End If
-            Else
+            ElseIf Not LayoutDefaultBuilding Then
                 LayoutAddColumnsDefault()
             End If
 

@@ -86,7 +86,12 @@ Partial Public Class usrViewGeneric
             GridEXAddHandlers()
 
             LayoutSaveGridEx()
-            LayoutLoadGridEx()
+            LayoutDefaultBuilding = True
+            Try
+                LayoutLoadGridEx()
+            Finally
+                LayoutDefaultBuilding = False
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "LayoutAddColumnsDefault")

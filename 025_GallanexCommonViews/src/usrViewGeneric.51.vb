@@ -31,6 +31,7 @@ Partial Public Class usrViewGeneric
     Inherits System.Windows.Forms.UserControl
 
 #Region "Variables"
+    Private LayoutDefaultBuilding As Boolean
 
 #End Region
 
@@ -245,6 +246,7 @@ Partial Public Class usrViewGeneric
                 ' Handlers are detached while the layout loads so column and filter changes
                 ' made by the load do not fire grid events.
                 GridEXRemoveHandlers()
+                Try
                 GridExLoadLayouts(My_COL1, My_COL2, Me.usrGridExGeneric.GridEX, HostFramework, GetDataMembersColorRule(dsColorsRule), HostTableName, EntityManager, Me.VirtualMode)
 
                 ' Touch scrolling doubles the scroll bar width, 32 pixels instead of 16.
@@ -296,8 +298,10 @@ Partial Public Class usrViewGeneric
 
                 ' The total row is forced on for every loaded layout, whatever the file says.
                 usrGridExGeneric.GridEX.TotalRow = Janus.Windows.GridEX.InheritableBoolean.True
-                GridEXAddHandlers()
-            Else
+                Finally
+                    GridEXAddHandlers()
+                End Try
+            ElseIf Not LayoutDefaultBuilding Then
                 LayoutAddColumnsDefault()
             End If
             ' These steps run after both a loaded layout and a default build.
@@ -391,7 +395,12 @@ Partial Public Class usrViewGeneric
             ' goes through the same load steps (scroll width, highlight, total row) as a saved
             ' one.
             LayoutSaveGridEx()
-            LayoutLoadGridEx()
+            LayoutDefaultBuilding = True
+            Try
+                LayoutLoadGridEx()
+            Finally
+                LayoutDefaultBuilding = False
+            End Try
 
             ' When running from a path containing "WEB", a shared Web.layout is written once.
             ' An existing file is never overwritten.
