@@ -148,7 +148,7 @@ Partial Public Class usrViewGeneric
 
                             Case ACTTableName.Calendar
 
-                                If PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".Show.Private") = "TRUE" Then
+                                If PreferencesEntity.GetValue(EntityViewMode.ToString & "." & EntityTabMode.ToString & ".Show.Private") <> "TRUE" Then
                                     sResults += IIf(sResults = String.Empty, "", " AND ") & "([CONTACT_1].PRIVATE != 'YES')"
                                 End If
 
