@@ -310,14 +310,14 @@ Partial Public Class usrViewGeneric
                             Else
 
                                 ' An open end is narrowed to a window around the current year. For
-                                ' year Y the range becomes 1/1/(Y-20) 11:59:59 PM to 1/1/(Y+20)
+                                ' year Y the range becomes 1/1/(Y-20) 12:00:00 AM to 1/1/(Y+20)
                                 ' 11:59:59 PM.
                                 If stend = "1/1/9999 11:59:59 PM" Then
                                     stend = "1/1/" & (Now.Date.Year + 20).ToString & " 11:59:59 PM"
                                 End If
 
                                 If stbeg = "1/1/1753 12:00:00 AM" Then
-                                    stbeg = "1/1/" & (Now.Date.Year - 20).ToString & " 11:59:59 PM"
+                                    stbeg = "1/1/" & (Now.Date.Year - 20).ToString & " 12:00:00 AM"
                                 End If
 
                                 Result = "(" & SQL.ConvertDataMemberForOLEDB2(HostTableName, EntityName, "ACTIVITY " & CurrentDateFieldName, Nothing, False, EntityManager) & " BETWEEN '" & stbeg & "' AND '" & stend & "' )"
