@@ -165,7 +165,7 @@ Partial Public Class usrViewGeneric
                                         Case "Create Date".ToUpper : DisplayName = "CREATE_DATE"
                                         Case "Edit Date".ToUpper : DisplayName = "EDIT_DATE"
                                         Case "Created By".ToUpper : DisplayName = "RECORD_CREATOR"
-                                        Case "Record Manage".ToUpper : DisplayName = "RECORD_MANAGER"
+                                        Case "Record Manager".ToUpper : DisplayName = "RECORD_MANAGER"
                                         Case "Date".ToUpper : DisplayName = "NOTE_DATE"
                                         Case "Regarding".ToUpper : DisplayName = "NOTE"
                                     End Select
