@@ -109,12 +109,13 @@ Public Class frmFREENagRegistration
     Public Shared Function GotInternet() As Boolean
         Try
             Dim objNetRequest As Net.HttpWebRequest = CType(Net.WebRequest.Create("http://www.vendor.example"), Net.HttpWebRequest)
-            Dim objNetResp As Net.HttpWebResponse = CType(objNetRequest.GetResponse(), Net.HttpWebResponse)
-            ' The response is read before Abort, so the status is still available.
-            objNetRequest.Abort()
-            If objNetResp.StatusCode = System.Net.HttpStatusCode.OK Then
-                Return True
-            End If
+            Using objNetResp As Net.HttpWebResponse = CType(objNetRequest.GetResponse(), Net.HttpWebResponse)
+                ' The response is read before Abort, so the status is still available.
+                objNetRequest.Abort()
+                If objNetResp.StatusCode = System.Net.HttpStatusCode.OK Then
+                    Return True
+                End If
+            End Using
         Catch xWebEx As Net.WebException
             Return False
         Catch ex As Exception

@@ -131,7 +131,7 @@ Public Class frmNagRegistration
     ''' </summary>
     Public Shared Function GotInternet() As Boolean
         Dim webReq As HttpWebRequest
-        Dim webResp As HttpWebResponse
+        Dim webResp As HttpWebResponse = Nothing
 
         Try
             webReq = WebRequest.Create("http://www.vendor.example")
@@ -144,6 +144,8 @@ Public Class frmNagRegistration
             Return False
         Catch ex As Exception
             Return False
+        Finally
+            If webResp IsNot Nothing Then webResp.Close()
         End Try
         Return False
     End Function

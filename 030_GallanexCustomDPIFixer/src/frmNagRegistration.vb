@@ -88,11 +88,12 @@ Public Class frmNagRegistration
         Try
             Dim req As System.Net.HttpWebRequest
             req = DirectCast(System.Net.HttpWebRequest.Create("http://www.gallanex.example"), System.Net.HttpWebRequest)
-            Dim resp As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse)
-            req.Abort()
-            If resp.StatusCode = Net.HttpStatusCode.OK Then
-                Return True
-            End If
+            Using resp As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse)
+                req.Abort()
+                If resp.StatusCode = Net.HttpStatusCode.OK Then
+                    Return True
+                End If
+            End Using
         Catch webEx As System.Net.WebException
             Return False
         Catch ex2 As Exception

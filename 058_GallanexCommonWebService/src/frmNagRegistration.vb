@@ -85,11 +85,12 @@ Public Class frmNagRegistration
     Public Shared Function GotInternet() As Boolean
         Try
             Dim request As HttpWebRequest = CType(WebRequest.Create("http://www.softwarevendor.example"), HttpWebRequest)
-            Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
-            request.Abort()
-            If (response.StatusCode = HttpStatusCode.OK) Then
-                Return True
-            End If
+            Using response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+                request.Abort()
+                If (response.StatusCode = HttpStatusCode.OK) Then
+                    Return True
+                End If
+            End Using
         Catch ex As WebException
             Return False
         Catch ex As Exception

@@ -114,13 +114,14 @@ Public Class frmNag
             ' exceptions and yield False.
             Dim objHttpWebRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create("http://www.gallanex.example")
 
-            Dim objHttpWebResponse As System.Net.HttpWebResponse = objHttpWebRequest.GetResponse
+            Using objHttpWebResponse As System.Net.HttpWebResponse = objHttpWebRequest.GetResponse
 
-            objHttpWebRequest.Abort()
+                objHttpWebRequest.Abort()
 
-            If objHttpWebResponse.StatusCode = Net.HttpStatusCode.OK Then
-                GotInternet = True
-            End If
+                If objHttpWebResponse.StatusCode = Net.HttpStatusCode.OK Then
+                    GotInternet = True
+                End If
+            End Using
         Catch objWebException As Net.WebException
             GotInternet = False
         Catch objException As Exception
