@@ -254,6 +254,8 @@ Partial Public Class usrViewGeneric
         Catch ex As Exception
             ' This tag differs from the method name. Search the log for this text.
             LogError.Write(ex, "RefreshSubEntityDataBindings")
+            RemoveHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
+            AddHandler usrGridExGeneric.GridEX.SelectionChanged, AddressOf GridEX1_SelectionChanged
         End Try
     End Sub
 
