@@ -307,10 +307,10 @@ Partial Public Class usrViewGeneric
                                         End If
 
                                     End If
-                                    ' At least one contact, company or group list is needed to
-                                    ' link the new item; otherwise the user is told and
+                                    ' At least one contact, company, group or opportunity list is
+                                    ' needed to link the new item; otherwise the user is told and
                                     ' nothing is created.
-                                    If EntityContacts Is Nothing And EntityCompanies Is Nothing And EntityGroups Is Nothing Then
+                                    If EntityContacts Is Nothing And EntityCompanies Is Nothing And EntityGroups Is Nothing And EntityOpportunity Is Nothing Then
                                         MessageBox.Show("There is no contact, company, group or opportunity selected at this time. Can not add a new item.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                         Exit Sub
                                     End If
