@@ -26,7 +26,7 @@ Public Class usrChartGeneric
     ''' <summary>
     ''' Raised for every toolbar or menu command before the built-in action runs.
     ''' </summary>
-    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrChartGeneric As usrChartGeneric, ByVal canceled As Boolean)
+    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrChartGeneric As usrChartGeneric, ByRef canceled As Boolean)
     Public Event EventCommandClick As EventHandlerCommand
 
     ''' <summary>

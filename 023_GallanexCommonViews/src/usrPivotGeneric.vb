@@ -14,7 +14,7 @@ Imports System.ComponentModel
 
 Public Class usrPivotGeneric
 
-    Public Delegate Sub EventHandlerCommand(ByVal sender As System.Object, ByVal CommandKey As String, ByVal usrPivotGeneric As usrPivotGeneric, ByVal canceled As Boolean)
+    Public Delegate Sub EventHandlerCommand(ByVal sender As System.Object, ByVal CommandKey As String, ByVal usrPivotGeneric As usrPivotGeneric, ByRef canceled As Boolean)
 
     ''' <summary>
     ''' The event is Shared, so every subscriber hears commands from every panel. The

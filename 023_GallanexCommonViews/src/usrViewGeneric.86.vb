@@ -39,7 +39,7 @@ Partial Public Class usrViewGeneric
     Inherits UserControl
 
     Public Delegate Sub EventHandlerCommand(sender As Object, CommandKey As String,
-                                            usrViewGeneric As usrViewGeneric, canceled As Boolean)
+                                            usrViewGeneric As usrViewGeneric, ByRef canceled As Boolean)
 
     Public Delegate Sub EventHandlerDoubleClicked(sender As Object, e As CustomDoubleClickEventArgs)
     Public Delegate Sub EventHandlerEntity(sender As Object, e As CustomEntityItemEventArgs)

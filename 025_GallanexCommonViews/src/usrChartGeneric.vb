@@ -17,7 +17,7 @@ Imports Gallanex.Common.GridEx
 
 Public Class usrChartGeneric
 
-    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrChartGeneric As usrChartGeneric, ByVal canceled As Boolean)
+    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrChartGeneric As usrChartGeneric, ByRef canceled As Boolean)
     Public Delegate Sub EventHandlerRefreshList(ByVal RefreshOptionsUI As Boolean)
     Public Delegate Sub EventHandlerSeriesPointSelected(ByVal EntityName As String, ByVal ChartControl As ChartControl, ByVal SeriesPoint As SeriesPoint, ByVal dataFilter As DataFilter)
 
@@ -421,7 +421,7 @@ Public Class usrChartGeneric
                     End Try
                 Next
 
-                If SelectedIndex > UiCommandManagerChart.Commands(mnuLayoutDropDown.Key).GetUIComboBox.Items.Count Then
+                If SelectedIndex >= UiCommandManagerChart.Commands(mnuLayoutDropDown.Key).GetUIComboBox.Items.Count Then
                     UiCommandManagerChart.Commands(mnuLayoutDropDown.Key).GetUIComboBox.SelectedIndex = UiCommandManagerChart.Commands(mnuLayoutDropDown.Key).GetUIComboBox.Items.Count - 1
                 Else
                     UiCommandManagerChart.Commands(mnuLayoutDropDown.Key).GetUIComboBox.SelectedIndex = SelectedIndex

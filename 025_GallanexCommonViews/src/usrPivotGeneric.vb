@@ -10,7 +10,7 @@ Imports DevExpress.Utils
 ''' type's shared layout folder, one of which is the current layout.
 ''' </summary>
 Public Class usrPivotGeneric
-    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrPivotGeneric As usrPivotGeneric, ByVal canceled As Boolean)
+    Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrPivotGeneric As usrPivotGeneric, ByRef canceled As Boolean)
     ''' <summary>
     ''' Shared, so a handler receives command clicks from every instance; the instance is passed as
     ''' usrPivotGeneric to tell them apart.

@@ -192,7 +192,7 @@ Partial Public Class usrViewGeneric
 
    End Sub
 
-   Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrViewGeneric As usrViewGeneric, ByVal canceled As Boolean)
+   Public Delegate Sub EventHandlerCommand(ByVal sender As Object, ByVal CommandKey As String, ByVal usrViewGeneric As usrViewGeneric, ByRef canceled As Boolean)
    Public Delegate Sub EventHandlerDoubleClicked(ByVal sender As Object, ByVal e As CustomDoubleClickEventArgs)
    Public Delegate Sub EventHandlerEntity(ByVal sender As Object, ByVal e As CustomEntityItemEventArgs)
    Public Delegate Sub EventHandlerEntitySelected(ByVal sender As Object, ByVal e As CustomEntityItemSelectedEventArgs)
