@@ -469,11 +469,11 @@ Partial Public Class usrViewGeneric
                                 If success = False Then Exit For
 
                             Next
-                            AddGridEXHandlers()
-                            AddHostAppplicationHandlers()
 
                         Finally
                             oProgressBar.Close()
+                            AddGridEXHandlers()
+                            AddHostAppplicationHandlers()
                         End Try
 
 

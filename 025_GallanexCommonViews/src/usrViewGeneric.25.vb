@@ -603,7 +603,8 @@ Partial Public Class usrViewGeneric
             Else
 
                 ' For several items the grid and host handlers are detached before the selection
-                ' is read, so those handlers do not run while records are removed.
+                ' is read, so those handlers do not run while records are removed. Both the Yes
+                ' and No branches attach them again.
                 GridEXRemoveHandlers()
                 RemoveHostAppplicationHandlers()
                 cCustomSubEntityList = GetCustomSubEntityListSelected(True)
@@ -614,7 +615,11 @@ Partial Public Class usrViewGeneric
 
                 intReturn = MessageBox.Show(sMsg, "Gallanex.UI.Impact.v5", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
-                If intReturn = DialogResult.No Then Return False
+                If intReturn = DialogResult.No Then
+                    GridEXAddHandlers()
+                    AddHostAppplicationHandlers()
+                    Return False
+                End If
                 oProgressBar = New frmProgressBar()
                 oProgressBar.Text = "Gallanex.UI.Impact.v5: deleting"
                 ' The progress window is shown only for more than 3 records, for example 4 or
@@ -684,6 +689,8 @@ Partial Public Class usrViewGeneric
                 Finally
                     ' Close runs even when the window was never shown, and also after an error.
                     oProgressBar.Close()
+                    GridEXAddHandlers()
+                    AddHostAppplicationHandlers()
                 End Try
                 If NeedtoRefresh Then RefreshList()
 
