@@ -166,16 +166,17 @@ Public Class usrGridExGeneric
     End Sub
 
     ''' <summary>
-    ''' Disables every highlight that FindNow added. Conditions are matched by the category string,
+    ''' Removes every highlight that FindNow added. Conditions are matched by the category string,
     ''' which must stay identical to the one FindNow assigns.
     ''' </summary>
     Private Sub ClearTemporaryFormatting()
 
         Try
 
-            For Each FormatCondition As GridExFunctions.myGridEXFormatCondition In GridEX.RootTable.FormatConditions
+            For i As Integer = GridEX.RootTable.FormatConditions.Count - 1 To 0 Step -1
+                Dim FormatCondition As GridExFunctions.myGridEXFormatCondition = GridEX.RootTable.FormatConditions(i)
                 If FormatCondition.Catagory = "TEMPORARY_HIGHLIGHT_CONDITION" Then
-                    FormatCondition.Enabled = False
+                    GridEX.RootTable.FormatConditions.RemoveAt(i)
                 End If
             Next
 
@@ -214,7 +215,7 @@ Public Class usrGridExGeneric
         Try
 
 
-            ' Earlier highlights are disabled before new ones are added, so only the current
+            ' Earlier highlights are removed before new ones are added, so only the current
             ' search stays highlighted.
             ClearTemporaryFormatting()
 

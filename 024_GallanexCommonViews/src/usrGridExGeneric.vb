@@ -136,14 +136,13 @@ Partial Public Class usrGridExGeneric
             lblStatus.Text = "Locating..."
 
             ' Every format condition in the root table must be a myGridEXFormatCondition. Any
-            ' other type throws here, and the catch ends the loop early, so later conditions keep
+            ' other type throws here, and the catch ends the loop early, so earlier conditions keep
             ' their highlight.
-            For Each formatcondition As Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition In GridEX.RootTable.FormatConditions
+            For i As Integer = GridEX.RootTable.FormatConditions.Count - 1 To 0 Step -1
+                Dim formatcondition As Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition = GridEX.RootTable.FormatConditions(i)
 
                 If formatcondition.Catagory = "TEMPORARY_HIGHLIGHT_CONDITION" Then
-                    ' Conditions are disabled rather than removed, so they stay in the
-                    ' FormatConditions collection.
-                    formatcondition.Enabled = False
+                    GridEX.RootTable.FormatConditions.RemoveAt(i)
                 End If
             Next
         Catch ex As Exception

@@ -66,7 +66,7 @@ Public Class usrGridExGeneric
     End Sub
 
     ''' <summary>
-    ''' Clearing resets the search box, drops the override a search sets on the view, disables the
+    ''' Clearing resets the search box, drops the override a search sets on the view, removes the
     ''' search highlights and removes the grid filter.
     ''' </summary>
     Private Sub uiBtnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnClear.Click
@@ -84,14 +84,15 @@ Public Class usrGridExGeneric
 
     ''' <summary>
     ''' Only conditions tagged TEMPORARY_HIGHLIGHT_CONDITION are touched, so other format conditions
-    ''' on the grid keep working. Tagged conditions are disabled, not removed from FormatConditions.
+    ''' on the grid keep working. Tagged conditions are removed from FormatConditions.
     ''' </summary>
     Private Sub ClearTemporaryFormatting()
         Try
 
-            For Each gridexformat As myGridEXFormatCondition In GridEX.RootTable.FormatConditions
+            For i As Integer = GridEX.RootTable.FormatConditions.Count - 1 To 0 Step -1
+                Dim gridexformat As myGridEXFormatCondition = GridEX.RootTable.FormatConditions(i)
                 If gridexformat.Catagory = "TEMPORARY_HIGHLIGHT_CONDITION" Then
-                    gridexformat.Enabled = False
+                    GridEX.RootTable.FormatConditions.RemoveAt(i)
                 End If
             Next
         Catch ex As Exception
@@ -116,12 +117,12 @@ Public Class usrGridExGeneric
     ''' Filters the grid to rows matching val and highlights the matching cells in yellow. An empty
     ''' fieldname searches every visible column; otherwise columns whose DataMember contains
     ''' fieldname are searched, ignoring case. Each column's condition is added with
-    ''' LogicalOperator.And, so a row must satisfy all of them to remain.
+    ''' LogicalOperator.Or, so a row remains when it satisfies any of them.
     ''' </summary>
     Friend Sub FindNow(ByVal fieldname As String, ByVal val As String)
         Try
 
-            ' Earlier highlights are disabled first, so an empty search or one with no matching
+            ' Earlier highlights are removed first, so an empty search or one with no matching
             ' columns leaves no old yellow cells behind.
             ClearTemporaryFormatting()
             If val = String.Empty Then
@@ -213,7 +214,7 @@ Public Class usrGridExGeneric
                                 ' day.
                                 gridfil2 = New GridEXFilterCondition(column, ConditionOperator.Between, CDate(val), CDate(val).AddDays(1).AddMilliseconds(-1))
 
-                                gridfil.AddCondition(LogicalOperator.And, gridfil2)
+                                gridfil.AddCondition(LogicalOperator.Or, gridfil2)
 
                                 Dim GridEXFormat1 As New myGridEXFormatCondition(Color.Black)
                                 GridEXFormat1.Column = column
@@ -236,7 +237,7 @@ Public Class usrGridExGeneric
                                 ' not a converted number.
                                 gridfil2 = New GridEXFilterCondition(column, ConditionOperator.Equal, val)
 
-                                gridfil.AddCondition(LogicalOperator.And, gridfil2)
+                                gridfil.AddCondition(LogicalOperator.Or, gridfil2)
 
                                 Dim GridEXFormat1 As New myGridEXFormatCondition(Color.Black)
                                 GridEXFormat1.Column = column
@@ -256,7 +257,7 @@ Public Class usrGridExGeneric
                                 Dim gridfil2 As New GridEXFilterCondition
                                 gridfil2 = New GridEXFilterCondition(column, ConditionOperator.Equal, val)
 
-                                gridfil.AddCondition(LogicalOperator.And, gridfil2)
+                                gridfil.AddCondition(LogicalOperator.Or, gridfil2)
 
                                 Dim GridEXFormat1 As New myGridEXFormatCondition(Color.Black)
                                 GridEXFormat1.Column = column
@@ -277,7 +278,7 @@ Public Class usrGridExGeneric
                             Dim gridfil2 As New GridEXFilterCondition
                             gridfil2 = New GridEXFilterCondition(column, ConditionOperator.Contains, val)
 
-                            gridfil.AddCondition(LogicalOperator.And, gridfil2)
+                            gridfil.AddCondition(LogicalOperator.Or, gridfil2)
 
                             Dim GridEXFormat1 As New myGridEXFormatCondition(Color.Black)
                             GridEXFormat1.Column = column
