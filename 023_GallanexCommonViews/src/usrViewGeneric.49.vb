@@ -174,10 +174,14 @@ Partial Public Class usrViewGeneric
             ' With nothing selected, no activity is scheduled.
             If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then Return
 
-            ' A single selected row goes through NewActivity with the ACT form and no contact
-            ' list. Several rows build a contact list first.
+            ' A single selected row goes through NewActivity with the configured edit style and no
+            ' contact list. Several rows build a contact list first.
             If usrGridExGeneric.GridEX.SelectedItems.Count = 1 Then
-                Dim EditStyle As Activities.EditStyle = Activities.EditStyle.ACTForm
+                odsTypesEditForms = Activities.LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, False)
+                Dim EditStyle As Activities.EditStyle = Activities.GetEditStyle(odsTypesEditForms, aActivityType.Name)
+                If EntityViewMode = GallanexEnumorators.EntityViewMode.Schedule_Young Or EntityViewMode = GallanexEnumorators.EntityViewMode.Schedule_Mature Then
+                    EditStyle = Activities.EditStyle.WithGallanexControl
+                End If
 
                 If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
                     EditStyle = Activities.EditStyle.ACTForm

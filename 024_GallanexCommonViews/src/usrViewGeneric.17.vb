@@ -249,6 +249,7 @@ Partial Public Class usrViewGeneric
         Dim oFRM As frmRecordHistory
         oFRM = New frmRecordHistory(HostApplication, HostFramework, Preferences, Nothing)
         oFRM.ShowDialog()
+        oFRM.Dispose()
     End Sub
 
     Private Sub HistoryEdit()
@@ -474,7 +475,8 @@ Partial Public Class usrViewGeneric
     End Sub
 
     ''' <summary>
-    ''' With one selected row, this opens the full activity form without a contact list. With more
+    ''' With one selected row, this opens the activity form in the type's configured style (the quick
+    ''' form in the month and week calendar views, the full form with Ctrl+Alt) without a contact list. With more
     ''' rows, it builds the attendee list from the selection and opens the quick form.
     ''' </summary>
     Private Sub ScheduleActivity(ByVal aActivityType As Act.Framework.Activities.ActivityType)
@@ -489,7 +491,8 @@ Partial Public Class usrViewGeneric
             ' The single-row path returns here and does not use the table-specific contact lookup
             ' below.
             If Me.usrGridExGeneric.GridEX.SelectedItems.Count = 1 Then
-                Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.EditStyle.FullMode
+                Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, aActivityType.Name)
+                If Me.EntityViewMode = GallanexEnumorators.EntityViewMode.EntityActivities_CalendarMonth Or Me.EntityViewMode = GallanexEnumorators.EntityViewMode.EntityActivities_CalendarWeek Then oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.Quick
                 If My.Computer.Keyboard.CtrlKeyDown = True And My.Computer.Keyboard.AltKeyDown Then oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.FullMode
                 Gallanex.Common.Classes.Activities.NewActivity(Me.HostApplication, Me.HostFramework, Me.EntityDataMode, aActivityType, oEditStyle, oGallanexSubEntityManagerExtendedActivity, oGallanexSubEntityManagerRelation)
                 Exit Sub

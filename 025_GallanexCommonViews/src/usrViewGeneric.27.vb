@@ -237,7 +237,11 @@ Partial Public Class usrViewGeneric
             Dim oRelationEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex) = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, Gallanex.Common.Classes.ACTData.GALLANEX_RELATION_ENTITY_NAME)
 
             If usrGridExGeneric.GridEX.SelectedItems.Count = 1 Then
-                Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.EditStyle.Modeless
+                Me.odsTypesEditForms = Gallanex.Common.Classes.Activities.LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, False)
+                Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, aActivityType.Name)
+                If Me.EntityViewMode = EntityViewMode.FirstSteps Or Me.EntityViewMode = EntityViewMode.Tempest Then
+                    oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.[Private]
+                End If
 
                 If My.Computer.Keyboard.CtrlKeyDown And My.Computer.Keyboard.AltKeyDown Then
                     oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.Modeless
@@ -305,6 +309,7 @@ Partial Public Class usrViewGeneric
             If oActivityType Is Nothing Then oActivityType = HostFramework.Activities.GetActivityType(1)
 
             ' Ensure that any form is displayed.
+            Me.odsTypesEditForms = Gallanex.Common.Classes.Activities.LoadActivityTypesFromXML(HostFramework, Preferences.xmlFileNameCalendarTypesEditForm, False)
             Dim oEditStyle As Gallanex.Common.Classes.Activities.EditStyle = Gallanex.Common.Classes.Activities.GetEditStyle(odsTypesEditForms, oActivityType.Name)
             If Me.EntityViewMode = EntityViewMode.FirstSteps Or Me.EntityViewMode = EntityViewMode.Tempest Then
                 oEditStyle = Gallanex.Common.Classes.Activities.EditStyle.[Private]
@@ -381,6 +386,7 @@ Partial Public Class usrViewGeneric
             RefreshList()
 
         End If
+        frmHistoryInsert.Dispose()
     End Sub
 
 
