@@ -750,11 +750,10 @@ Partial Public Class usrViewGeneric
                         End If
                     Next
 
-                    ' VB declares the upper bound, not the length, so the array holds
-                    ' NumSelectedRows + 1 entries. With 3 selected records the indexes run 0..3,
-                    ' and index 3 is never filled, so it stays Guid.Empty. The same holds for the
-                    ' all-rows branch below.
-                    Dim arrRecordGuid(NumSelectedRows) As Guid
+                    ' VB declares the upper bound, not the length, so the bound is
+                    ' NumSelectedRows - 1. With 3 selected records the indexes run 0..2. The same
+                    ' holds for the all-rows branch below.
+                    Dim arrRecordGuid(NumSelectedRows - 1) As Guid
                     Dim currentRecordGuid As Integer = 0
                     For Each item As GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
                         If item.GetRow.RowType = Janus.Windows.GridEX.RowType.Record Then
@@ -787,7 +786,7 @@ Partial Public Class usrViewGeneric
                         End If
                     Next
 
-                    Dim arrRecordGuid(NumSelectedRows) As Guid
+                    Dim arrRecordGuid(NumSelectedRows - 1) As Guid
                     Dim currentRecordGuid As Integer = 0
 
                     For Indx As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1

@@ -51,6 +51,7 @@ Partial Public Class usrViewGeneric
                         Case Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.Opportunities
                             Preferences.CurrentGridExLayoutFileName(EntityName, "OpportunitiesView") = Value
                         Case Else
+                            Preferences.CurrentGridExLayoutFileName(EntityName, "GroupsView") = Value
                     End Select
                 Case Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.ListView
                     Preferences.CurrentGridExLayoutFileName(EntityName, "ListView") = Value
@@ -247,7 +248,7 @@ Partial Public Class usrViewGeneric
                     ' The first pass counts only record rows so the second pass can fill the
                     ' array in step. Group headers, totals and other non-record rows are
                     ' skipped in both passes, so the two filters must stay identical.
-                    Dim IDs(lCount) As Guid
+                    Dim IDs(lCount - 1) As Guid
                     Dim lCount2 As Integer = 0
 
                     For Each selection As GridEXSelectedItem In usrGridExGeneric.GridEX.SelectedItems
@@ -273,7 +274,7 @@ Partial Public Class usrViewGeneric
                         If cGridRow.RowType = RowType.Record Then lCount += 1
                     Next
 
-                    Dim IDs(lCount) As Guid
+                    Dim IDs(lCount - 1) As Guid
                     Dim lCount2 As Integer = 0
 
                     For i As Integer = 0 To usrGridExGeneric.GridEX.RowCount - 1
