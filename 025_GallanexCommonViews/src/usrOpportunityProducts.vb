@@ -1113,9 +1113,9 @@ Public Class usrOpportunityProducts
                 xCurrentProductPosition = CType(GridEX_LineItems.GetRow.DataRow.Item("OPPORTUNITYPRODUCT Position"), Object)
 
 
-                ' Positions are compared with the row count because they are 1-based, as set in
-                ' RefreshProductList.
-                If xCurrentProductPosition <= CurrentOpportunityProducts.Rows.Count Then
+                ' Positions are 1-based, as set in RefreshProductList, so position 1 cannot move
+                ' up.
+                If xCurrentProductPosition > 1 Then
                     GridEX_LineItems.GetRow.DataRow.Item("OPPORTUNITYPRODUCT Position") = xCurrentProductPosition - 1
                     CurrentOpportunityProducts.AcceptChanges()
                     Dim xRowDown As DataRow
@@ -1125,14 +1125,14 @@ Public Class usrOpportunityProducts
                         If xRowDown("OPPORTUNITYPRODUCT Position") = xCurrentProductPosition - 1 And Not xRowDown("OPPORTUNITYPRODUCT ID").ToString = xCurrentProductGuid.ToString Then
                             xRowDown("OPPORTUNITYPRODUCT Position") = xRowDown("OPPORTUNITYPRODUCT Position") + 1
                             If GridEX_LineItems.GetRow.AbsolutePosition > 1 Then
-                                mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.False
-                            Else
                                 mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.True
+                            Else
+                                mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.False
                             End If
                             If GridEX_LineItems.GetRow.AbsolutePosition < GridEX_LineItems.RecordCount Then
-                                mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.False
-                            Else
                                 mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.True
+                            Else
+                                mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.False
                             End If
                             Exit For
                         End If
@@ -1175,7 +1175,7 @@ Public Class usrOpportunityProducts
                 xCurrentProductPosition = CType(GridEX_LineItems.GetRow.DataRow.Item("OPPORTUNITYPRODUCT Position"), Object)
 
 
-                If xCurrentProductPosition <= CurrentOpportunityProducts.Rows.Count Then
+                If xCurrentProductPosition < CurrentOpportunityProducts.Rows.Count Then
                     GridEX_LineItems.GetRow.DataRow.Item("OPPORTUNITYPRODUCT Position") = xCurrentProductPosition + 1
                     CurrentOpportunityProducts.AcceptChanges()
                     Dim xRowDown As DataRow
@@ -1183,14 +1183,14 @@ Public Class usrOpportunityProducts
                         If xRowDown("OPPORTUNITYPRODUCT Position") = xCurrentProductPosition + 1 And Not xRowDown("OPPORTUNITYPRODUCT ID").ToString = xCurrentProductGuid.ToString Then
                             xRowDown("OPPORTUNITYPRODUCT Position") = xRowDown("OPPORTUNITYPRODUCT Position") - 1
                             If GridEX_LineItems.GetRow.AbsolutePosition > 1 Then
-                                mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.False
-                            Else
                                 mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.True
+                            Else
+                                mnuMoveUp.Enabled = Janus.Windows.UI.InheritableBoolean.False
                             End If
                             If GridEX_LineItems.GetRow.AbsolutePosition < GridEX_LineItems.RecordCount Then
-                                mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.False
-                            Else
                                 mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.True
+                            Else
+                                mnuMoveDown.Enabled = Janus.Windows.UI.InheritableBoolean.False
                             End If
                             Exit For
                         End If
