@@ -50,9 +50,9 @@ Partial Public Class usrViewGeneric
                            "   FULL JOIN COMPANY_" & strEntityNoSpaces & " ON COMPANY_" & strEntityNoSpaces & "." & strEntityNoSpaces & "ID = " & strEntityNoSpaces & "." & strEntityNoSpaces & "ID " & _
                            "  FULL JOIN COMPANY ON COMPANY_" & strEntityNoSpaces & ".COMPANYID = COMPANY.Companyid " & _
                            "  FULL JOIN CONTACT ON CONTACT_" & strEntityNoSpaces & ".CONTACTID = CONTACT.Contactid " & _
-                           "  FULL JOIN GROUP_PROJECTS ON GROUP_" & strEntityNoSpaces & "." & strEntityNoSpaces & "ID = " & strEntityNoSpaces & "." & strEntityNoSpaces & "ID " & _
+                           "  FULL JOIN GROUP_" & strEntityNoSpaces & " ON GROUP_" & strEntityNoSpaces & "." & strEntityNoSpaces & "ID = " & strEntityNoSpaces & "." & strEntityNoSpaces & "ID " & _
                            "  FULL JOIN [GROUP] ON [GROUP].GROUPID = GROUP_" & strEntityNoSpaces & ".GROUPID " & _
-                           "  FULL JOIN OPPORTUNITY_PROJECTS ON OPPORTUNITY_" & strEntityNoSpaces & "." & strEntityNoSpaces & "ID = " & strEntityNoSpaces & "." & strEntityNoSpaces & "ID " & _
+                           "  FULL JOIN OPPORTUNITY_" & strEntityNoSpaces & " ON OPPORTUNITY_" & strEntityNoSpaces & "." & strEntityNoSpaces & "ID = " & strEntityNoSpaces & "." & strEntityNoSpaces & "ID " & _
                            "  FULL JOIN OPPORTUNITY ON OPPORTUNITY.Opportunityid = OPPORTUNITY_" & strEntityNoSpaces & ".OPPORTUNITYID "
             '
 
@@ -174,17 +174,17 @@ Partial Public Class usrViewGeneric
                     ' The entity ID and both parent columns are always grouped, which matches
                     ' the three fixed columns in the SELECT.
                     strSelect = "GROUP BY " & _
-                                "[" & Me.EntityName.ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID] , " & _
-                                "[" & Me.EntityName.ToUpper & "].[ParentEntityID], " & _
-                                "[" & Me.EntityName.ToUpper & "].[ParentEntityName] "
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID] , " & _
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityID], " & _
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityName] "
                 Else
                     ' The ID alias joins the entity name as written with the upper-cased name
                     ' plus "ID". The distinct step finds this column by name through
                     ' DataTable's case-insensitive column lookup.
                     strSelect = "SELECT " & _
-                                "[" & Me.EntityName.ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID]" & " AS [" & Me.EntityName & " " & Me.EntityName.ToUpper & "ID], " & _
-                                "[" & Me.EntityName.ToUpper & "].[ParentEntityID]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityID], " & _
-                                "[" & Me.EntityName.ToUpper & "].[ParentEntityName]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityName]"
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID]" & " AS [" & Me.EntityName & " " & Me.EntityName.ToUpper & "ID], " & _
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityID]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityID], " & _
+                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityName]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityName]"
                 End If
                 '
                 ' Gather series from chart control
@@ -206,7 +206,7 @@ Partial Public Class usrViewGeneric
                                                                                    EntityManager)
                             '
                             If strTempChartFieldName <> String.Empty Then
-                                strTempChartFieldName &= " AS [" & s.ArgumentDataMember & "]"
+                                If Not isGroupby Then strTempChartFieldName &= " AS [" & s.ArgumentDataMember & "]"
                                 If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                             End If
 
@@ -225,7 +225,7 @@ Partial Public Class usrViewGeneric
                                                                                        EntityManager)
                                 '
                                 If strTempChartFieldName <> String.Empty Then
-                                    strTempChartFieldName &= " AS [" & dm & "]"
+                                    If Not isGroupby Then strTempChartFieldName &= " AS [" & dm & "]"
                                     If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                                 End If
 
@@ -259,7 +259,7 @@ Partial Public Class usrViewGeneric
                                                                                EntityManager)
                                     '
                                     If strTempChartFieldName <> String.Empty Then
-                                        strTempChartFieldName &= " AS [" & strTempSummaryField & "]"
+                                        If Not isGroupby Then strTempChartFieldName &= " AS [" & strTempSummaryField & "]"
                                         If Not strSelect.ToUpper.Contains(strTempChartFieldName.ToUpper) Then strSelect = strSelect & "," & strTempChartFieldName
                                     End If
 
@@ -291,7 +291,7 @@ Partial Public Class usrViewGeneric
                                 Dim strTempPivotSelect As String = String.Empty
                                 '
                                 If isGroupby Then
-                                    strTempPivotSelect = strTempPivotFieldSelect & " AS [" & f.FieldName & "]"
+                                    strTempPivotSelect = strTempPivotFieldSelect
                                 Else
                                     strTempPivotSelect = strTempPivotFieldSelect & " AS [" & f.FieldName & "]"
                                 End If
