@@ -448,6 +448,7 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToGroups")
+            Me.RefreshList()
         Finally
             If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
                 oProgressBar.Close()
@@ -663,6 +664,7 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "AttachToParent")
+            Me.RefreshList()
         Finally
             If oProgressBar IsNot Nothing AndAlso oProgressBar.Visible Then
                 oProgressBar.Close()

@@ -44,6 +44,7 @@ Partial Public Class usrViewGeneric
 	''' </summary>
 	Private Sub AttachToCompanies()
 		Dim Selector As frmSelectGroupCompany = Nothing
+		Dim originalCursor As Cursor = Cursor.Current
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -85,7 +86,6 @@ Partial Public Class usrViewGeneric
 					oProgressBar.Show()
 					oProgressBar.Refresh()
 				End If
-				Dim originalCursor As Cursor = Cursor.Current
 				Cursor.Current = Cursors.WaitCursor
 				Dim oRow As GridEXSelectedItem
 				For Each oRow In usrGridExGeneric.GridEX.SelectedItems
@@ -136,6 +136,7 @@ Partial Public Class usrViewGeneric
 			Me.RefreshList()
 		Finally
 			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			Cursor.Current = originalCursor
 			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 
@@ -147,6 +148,7 @@ Partial Public Class usrViewGeneric
 	''' </summary>
 	Private Sub AttachToGroups()
 		Dim Selector As frmSelectGroupCompany = Nothing
+		Dim originalCursor As Cursor = Cursor.Current
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -182,7 +184,6 @@ Partial Public Class usrViewGeneric
 					oProgressBar.Show()
 					oProgressBar.Refresh()
 				End If
-				Dim originalCursor As Cursor = Cursor.Current
 				Cursor.Current = Cursors.WaitCursor
 				Dim oRow As GridEXSelectedItem
 				For Each oRow In usrGridExGeneric.GridEX.SelectedItems
@@ -221,8 +222,10 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "AttachToGroups")
+			Me.RefreshList()
 		Finally
 			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			Cursor.Current = originalCursor
 			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 
@@ -234,6 +237,7 @@ Partial Public Class usrViewGeneric
 	''' </summary>
 	Private Sub AttachToParent()
 		Dim Selector As frmSelectEntityAndSubItem = Nothing
+		Dim originalCursor As Cursor = Cursor.Current
 
 		Try
 			If usrGridExGeneric.GridEX.SelectedItems.Count = 0 Then
@@ -264,7 +268,6 @@ Partial Public Class usrViewGeneric
 					oProgressBar.Show()
 					oProgressBar.Refresh()
 				End If
-				Dim originalCursor As Cursor = Cursor.Current
 				Cursor.Current = Cursors.WaitCursor
 				Dim oRow As GridEXSelectedItem
 				For Each oRow In usrGridExGeneric.GridEX.SelectedItems
@@ -305,8 +308,10 @@ Partial Public Class usrViewGeneric
 			MessageBox.Show(ex.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Catch ex As Exception
 			LogError.Write(ex, "AttachToParent")
+			Me.RefreshList()
 		Finally
 			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			Cursor.Current = originalCursor
 			If Selector IsNot Nothing Then Selector.Dispose()
 		End Try
 

@@ -18,6 +18,7 @@ Partial Public Class usrViewGeneric
 
     Private Sub AttachToCompanies()
         Dim f As frmSelectGroupCompany = Nothing
+        Dim oCursor As Cursor = Cursor.Current
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -65,7 +66,6 @@ Partial Public Class usrViewGeneric
                     oProgressBar.Refresh()
                 End If
 
-                Dim oCursor As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
 
                 For Each oSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
@@ -116,12 +116,14 @@ Partial Public Class usrViewGeneric
             RefreshList()
         Finally
             If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = oCursor
             If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
     Private Sub AttachToGroups()
         Dim f As frmSelectGroupCompany = Nothing
+        Dim oCursor As Cursor = Cursor.Current
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -159,7 +161,6 @@ Partial Public Class usrViewGeneric
                     oProgressBar.Refresh()
                 End If
 
-                Dim oCursor As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
 
                 For Each oSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
@@ -198,14 +199,17 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ePermission.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToGroups")
+            RefreshList()
         Finally
             If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = oCursor
             If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
     Private Sub AttachToParent()
         Dim f As frmSelectEntityAndSubItem = Nothing
+        Dim oCursor As Cursor = Cursor.Current
         Try
             If (usrGridExGeneric.GridEX.SelectedItems.Count = 0) Then
                 MessageBox.Show("Please select one or more rows from the list.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -234,7 +238,6 @@ Partial Public Class usrViewGeneric
                     oProgressBar.Refresh()
                 End If
 
-                Dim oCursor As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
 
                 For Each oSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In Me.usrGridExGeneric.GridEX.SelectedItems
@@ -277,8 +280,10 @@ Partial Public Class usrViewGeneric
             MessageBox.Show(ePermission.Message, "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Catch ex As Exception
             LogError.Write(ex, "AttachToParent")
+            RefreshList()
         Finally
             If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+            Cursor.Current = oCursor
             If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
