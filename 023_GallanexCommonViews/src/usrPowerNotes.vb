@@ -107,9 +107,12 @@ Public Class usrPowerNotes
   End Sub
 
   Private Sub GridEX_PowerNotes_AddingRecord(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-    ' The new note is numbered from the grid's RowCount so it sorts after the existing notes, and
+    ' The new note is numbered one past the highest Item so it sorts after the existing notes, and
     ' it gets its own Guid for the move commands.
-    GridEX_PowerNotes.GetRow.DataRow.Item("Item") = (GridEX_PowerNotes.RowCount + 1)
+    Dim intMaxItem As Integer = 0
+    Dim oMaxItem As Object = oDSPowerNotes.Tables("PowerNotes").Compute("Max(Item)", "")
+    If oMaxItem IsNot DBNull.Value Then intMaxItem = CInt(oMaxItem)
+    GridEX_PowerNotes.GetRow.DataRow.Item("Item") = intMaxItem + 1
     GridEX_PowerNotes.GetRow.DataRow.Item("guid") = System.Guid.NewGuid
   End Sub
 #End Region

@@ -97,9 +97,12 @@ Partial Public Class usrPowerNotes
     End Sub
 
     Private Sub GridEX_PowerNotes_AddingRecord(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        ' A new note goes to the end of the order. For example, with 3 rows it gets Item 4. The
+        ' A new note goes to the end of the order. For example, with Items 1 and 3 it gets Item 4. The
         ' guid lets the move commands tell rows apart when two share an Item value.
-        sender.getrow.datarow.Item("Item") = sender.rowcount + 1
+        Dim intMaxItem As Integer = 0
+        Dim oMaxItem As Object = oDSPowerNotes.Tables("PowerNotes").Compute("Max(Item)", "")
+        If oMaxItem IsNot DBNull.Value Then intMaxItem = CInt(oMaxItem)
+        sender.getrow.datarow.Item("Item") = intMaxItem + 1
         sender.getrow.datarow.Item("guid") = System.Guid.NewGuid
     End Sub
 

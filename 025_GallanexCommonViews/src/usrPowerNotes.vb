@@ -106,11 +106,14 @@ Public Class usrPowerNotes
     End Sub
 
     ''' <summary>
-    ''' Appends the new note after the existing ones. With 3 rows the new row gets Item 4. The guid
-    ''' is what the move commands use to tell rows apart.
+    ''' Appends the new note after the existing ones. With Items 1 and 3 the new row gets Item 4. The
+    ''' guid is what the move commands use to tell rows apart.
     ''' </summary>
     Private Sub GridEX_PowerNotes_AddingRecord(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        sender.getrow.datarow.Item("Item") = sender.rowcount + 1
+        Dim intMaxItem As Integer = 0
+        Dim oMaxItem As Object = oDSPowerNotes.Tables("PowerNotes").Compute("Max(Item)", "")
+        If oMaxItem IsNot DBNull.Value Then intMaxItem = CInt(oMaxItem)
+        sender.getrow.datarow.Item("Item") = intMaxItem + 1
         sender.getrow.datarow.Item("guid") = Guid.NewGuid()
 
     End Sub
