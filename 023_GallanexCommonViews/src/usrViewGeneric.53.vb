@@ -539,14 +539,14 @@ Partial Public Class usrViewGeneric
 
             'set the value in the GridEX
             If Not SubEntityFieldDescriptor Is Nothing Then
-                'set the GridEX value
-                usrGridExGeneric.GridEX.GetRow.DataRow.item(oString) = iOrder
-
                 'set the field Value
                 SubEntityFieldDescriptor.SetValue(currentEntity, iOrder)
 
                 'save the field value
                 currentEntity.Update()
+
+                'set the GridEX value
+                usrGridExGeneric.GridEX.GetRow.DataRow.item(oString) = iOrder
             End If
 
 
@@ -588,15 +588,14 @@ Partial Public Class usrViewGeneric
 
             'set the value in the GridEX
             If Not SubEntityFieldDescriptor Is Nothing Then
-                'set the GridEX value
-
-                usrGridExGeneric.GridEX.GetRow.DataRow.item(oString) = iOrder
-
                 'set the field Value
                 SubEntityFieldDescriptor.SetValue(currentEntity, iOrder)
 
                 'save the field value
                 currentEntity.Update()
+
+                'set the GridEX value
+                usrGridExGeneric.GridEX.GetRow.DataRow.item(oString) = iOrder
             End If
 
         Catch exPerm As Act.Framework.PermissionDeniedException

@@ -46,8 +46,8 @@ Partial Public Class usrViewGeneric
 #Region " Control Procedures "
 
     ''' <summary>
-    ''' Lowers the current row's PositionInList by one, updates the grid cell, and saves the
-    ''' entity. For example, position 4 becomes 3.
+    ''' Lowers the current row's PositionInList by one, saves the entity, and then updates the
+    ''' grid cell. For example, position 4 becomes 3.
     ''' </summary>
     Private Sub GridExRowMoveUp()
         Try
@@ -63,9 +63,9 @@ Partial Public Class usrViewGeneric
                 Dim selectedContact As CustomSubEntityGallanex = GetSubEntityItem(Me.usrGridExGeneric.GridEX.GetRow())
 
                 If entFilterField Is Nothing = False Then
-                    Me.usrGridExGeneric.GridEX.GetRow.DataRow.item(entFilterFieldnameUpper) = myindex
                     entFilterField.SetValue(selectedContact, myindex)
                     selectedContact.Update()
+                    Me.usrGridExGeneric.GridEX.GetRow.DataRow.item(entFilterFieldnameUpper) = myindex
                 End If
             End If
         Catch ex As PermissionDeniedException
@@ -91,9 +91,9 @@ Partial Public Class usrViewGeneric
                 Dim selectedContact As CustomSubEntityGallanex = GetSubEntityItem(Me.usrGridExGeneric.GridEX.GetRow())
 
                 If entFilterField Is Nothing = False Then
-                    Me.usrGridExGeneric.GridEX.GetRow.DataRow.item(entFilterFieldnameUpper) = myindex
                     entFilterField.SetValue(selectedContact, myindex)
                     selectedContact.Update()
+                    Me.usrGridExGeneric.GridEX.GetRow.DataRow.item(entFilterFieldnameUpper) = myindex
                 End If
             End If
         Catch ex As PermissionDeniedException

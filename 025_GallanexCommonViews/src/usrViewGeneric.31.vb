@@ -386,9 +386,9 @@ Partial Public Class usrViewGeneric
         If Not Field Is Nothing Then
           ' The grid cell and the stored record get the same new position, so the list order shows
           ' without a reload.
-          usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) = NewPostion
           Field.SetValue(oItem, NewPostion)
           oItem.Update()
+          usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) = NewPostion
         End If
       End If
     Catch ex As Act.Framework.PermissionDeniedException
@@ -411,9 +411,9 @@ Partial Public Class usrViewGeneric
         Dim Field As CustomEntityFieldDescriptor = Classes.CustomSubEntity.GetFieldDescriptorByAlias("PositionInList", EntityManager)
         Dim oItem As CustomSubEntityGallanex = GetCustomSubEntity(usrGridExGeneric.GridEX.GetRow())
         If Not Field Is Nothing Then
-          usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) = NewPostion
           Field.SetValue(oItem, NewPostion)
           oItem.Update()
+          usrGridExGeneric.GridEX.GetRow().DataRow.item(StrField) = NewPostion
         End If
       End If
     Catch ex As Act.Framework.PermissionDeniedException
