@@ -176,6 +176,7 @@ Partial Public Class usrViewGeneric
             ' When both panels are open, the pivot export overwrites the same file and replaces
             ' the chart image, so only one image is printed.
             If uiPanelPivot.Closed = False Then
+                If img IsNot Nothing Then img.Dispose()
                 If Me.usrPivotGeneric IsNot Nothing Then
                     Me.usrPivotGeneric.ExportToImage(filename)
                 End If
@@ -200,7 +201,7 @@ Partial Public Class usrViewGeneric
     End Sub
     Private Sub ToggleEditMode()
         Try
-            If Me.usrGridExGeneric.GridEX.AllowEdit = InheritableBoolean.True Then
+            If Me.usrGridExGeneric.GridEX.AllowEdit = InheritableBoolean.False Then
                 Me.Gridex_AllowEdit("TRUE")
                 mnuEditMode.ImageIndex = 83
                 Me.PreferencesEntity.SetValue("EditSwitch", "TRUE")
