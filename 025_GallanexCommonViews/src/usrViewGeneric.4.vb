@@ -64,7 +64,7 @@ Partial Public Class usrViewGeneric
                             blnDuplicate = True
                         End If
                     Next
-                    If blnDuplicate = False Then colSortCriteria.Add(newSortCriteria)
+                    If blnDuplicate = False AndAlso newSortCriteria IsNot Nothing Then colSortCriteria.Add(newSortCriteria)
 
                 End If
             Next
