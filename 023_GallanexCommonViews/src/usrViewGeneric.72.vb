@@ -30,6 +30,7 @@ Partial Public Class usrViewGeneric
 #Region "Copy Fields"
 
     Private Sub FieldCopy()
+        Dim frmCopy As Gallanex.Common.Classes.frmCopy = Nothing
 
 
         Try
@@ -40,7 +41,7 @@ Partial Public Class usrViewGeneric
 
             ' The copy dialog gets this view's entity manager so both field lists come from the
             ' entity shown here.
-            Dim frmCopy As New Gallanex.Common.Classes.frmCopy(EntityManager)
+            frmCopy = New Gallanex.Common.Classes.frmCopy(EntityManager)
             If frmCopy.ShowDialog = Windows.Forms.DialogResult.OK Then
 
 
@@ -178,10 +179,13 @@ Partial Public Class usrViewGeneric
         Catch exp As Exception
             MessageBox.Show(exp.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 
+        Finally
+            If frmCopy IsNot Nothing Then frmCopy.Dispose()
         End Try
     End Sub
 
     Private Sub MarkRecordManager()
+        Dim frmUsers As Classes.frmUsers = Nothing
 
         Try
             HostApplication.SuspendLayout()
@@ -211,7 +215,7 @@ Partial Public Class usrViewGeneric
 
 
                 '== Prompt for the record manager to allocate
-                Dim frmUsers As New Classes.frmUsers
+                frmUsers = New Classes.frmUsers
 
                 ' Every user is offered. Several can be picked, and they are shared out over the
                 ' records.
@@ -309,6 +313,8 @@ Partial Public Class usrViewGeneric
 
         Catch exp As Exception
             LogError.Write(exp, "MarkRecordManager")
+        Finally
+            If frmUsers IsNot Nothing Then frmUsers.Dispose()
         End Try
 
     End Sub

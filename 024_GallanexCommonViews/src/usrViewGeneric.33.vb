@@ -327,11 +327,12 @@ Partial Public Class usrViewGeneric
 	''' </summary>
 	Private Sub FieldReplace()
 		Dim frmReplace As frmReplace = Nothing
+		Dim originalCursor As Cursor = Nothing
 		Try
 			frmReplace = New frmReplace(HostFramework, EntityManager)
 			If frmReplace.ShowDialog = Windows.Forms.DialogResult.OK Then
 				If Not frmReplace.FieldDescriptor Is Nothing Then
-					Dim originalCursor As Cursor = Cursor.Current
+					originalCursor = Cursor.Current
 					' The wait cursor is set before the confirmation prompt, so it is already
 					' showing while that prompt is open.
 					Cursor.Current = Cursors.WaitCursor
@@ -414,6 +415,7 @@ Partial Public Class usrViewGeneric
 			LogError.Write(ex, "MarkSelectedOther")
 		Finally
 			If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+			If originalCursor IsNot Nothing Then Cursor.Current = originalCursor
 			If frmReplace IsNot Nothing Then frmReplace.Dispose()
 		End Try
 	End Sub

@@ -172,9 +172,10 @@ Partial Public Class usrViewGeneric
   ''' </summary>
   Private Sub FieldCopy()
     Dim currentCursor As Cursor = Nothing
+    Dim oField As frmCopy = Nothing
     Try
       ' show the field copy window
-      Dim oField As frmCopy = New frmCopy(Me.EntityManager)
+      oField = New frmCopy(Me.EntityManager)
       If oField.ShowDialog() = DialogResult.OK Then
         If (Not oField.FieldDescriptorFrom Is Nothing) And (Not oField.FieldDescriptorInto Is Nothing) Then
           currentCursor = Cursor.Current
@@ -267,6 +268,7 @@ Partial Public Class usrViewGeneric
     Finally
       If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
       If currentCursor IsNot Nothing Then Cursor.Current = currentCursor
+      If oField IsNot Nothing Then oField.Dispose()
     End Try
   End Sub
 

@@ -43,6 +43,7 @@ Partial Public Class usrViewGeneric
 
   Private Sub FieldReplace()
     Dim f As frmReplace
+    Dim oCursor As System.Windows.Forms.Cursor = Nothing
 
     Try
       f = New Classes.frmReplace(Me.HostFramework, Me.EntityManager)
@@ -52,7 +53,7 @@ Partial Public Class usrViewGeneric
 
 
           ' The current cursor is saved here so it can be restored once the loop finishes.
-          Dim oCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
+          oCursor = System.Windows.Forms.Cursor.Current
           System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
           'Replace only selected rows
@@ -174,6 +175,7 @@ Partial Public Class usrViewGeneric
 
     Finally
       If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If oCursor IsNot Nothing Then System.Windows.Forms.Cursor.Current = oCursor
       If f IsNot Nothing Then f.Dispose()
     End Try
 
@@ -435,11 +437,13 @@ Partial Public Class usrViewGeneric
     Finally
       If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
       If oCursor IsNot Nothing Then System.Windows.Forms.Cursor.Current = oCursor
+      If f IsNot Nothing Then f.Dispose()
     End Try
 
   End Sub
 
   Private Sub MarkRecordManager()
+    Dim f As frmUsers = Nothing
 
     Try
       ' Record managers are only assigned to selected rows. With no selection the method returns
@@ -464,7 +468,7 @@ Partial Public Class usrViewGeneric
 
       ' Every user in the framework is offered. The ones picked in the list are the ones
       ' distributed over the records.
-      Dim f As New frmUsers
+      f = New frmUsers
       For Each oUser As User In Me.HostFramework.Users.Users
         f.lstUsers.Items.Add(oUser)
       Next
@@ -534,6 +538,9 @@ Partial Public Class usrViewGeneric
     Catch ex As Exception
       LogError.Write(ex, "MarkRecordManager")
 
+    Finally
+      If Not oProgressBar Is Nothing AndAlso oProgressBar.Visible Then oProgressBar.Close()
+      If f IsNot Nothing Then f.Dispose()
     End Try
 
   End Sub
