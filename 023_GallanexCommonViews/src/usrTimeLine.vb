@@ -403,6 +403,7 @@ Public Class usrTimeLine
 
         uf = New TimeLine_GroupByForm
         res = uf.ShowDialog(Me.HostFramework, Me.timeLine1, Me.UsrViewCalendar.PreferencesCVP)
+        uf.Dispose()
 
         ' Repaints after any dialog result other than None, since the dialog works directly on
         ' timeLine1.

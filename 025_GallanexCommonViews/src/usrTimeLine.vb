@@ -425,6 +425,7 @@ Public Class usrTimeLine
         If frm.ShowDialog(Me.HostFramework, Me.timeLine1, Me.UsrViewCalendar.PreferencesCVP) <> 0 Then
             Me.Refresh()
         End If
+        frm.Dispose()
     End Sub
     Private Sub uiBtnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSettings.Click
         Me.UsrViewCalendar.OpenAbout("TabTimeLines")
@@ -701,6 +702,7 @@ Public Class usrTimeLine
                         Dim TLFC As New Janus.Windows.TimeLine.TimeLineFormatCondition()
                         Dim TLFC2 As Janus.Windows.TimeLine.TimeLineFilterCondition
 
+                        ColorOperator = Nothing
                         If rule.ConditionOperator <> Janus.Windows.GridEX.ConditionOperator.None Then
                             Select Case rule.ConditionOperator
                                 Case Janus.Windows.GridEX.ConditionOperator.BeginsWith
