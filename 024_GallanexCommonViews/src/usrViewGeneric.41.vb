@@ -203,6 +203,7 @@ Partial Public Class usrViewGeneric
             'moving SplitContainer and its child panels
             ' leave current position as new base position
             m_Moving = False
+            Me.Cursor = Cursors.Default
             ' The splitter moves only here, on mouse up; during the drag only the pending value
             ' changes. SplitterDistance throws for an out-of-range value, and that is logged
             ' below.

@@ -563,6 +563,7 @@ Partial Public Class usrViewGeneric
         Handles pbPullDown.MouseUp, pbPullRight.MouseUp, pbPullLeft.MouseUp, pbPullUp.MouseUp
         Try
             m_Moving = False
+            Me.Cursor = Cursors.Default
             ' The distance gathered in MouseMove is applied only on release, then cleared so
             ' the next drag starts from 0.
             If m_SplitterDistance > 0 Then
@@ -751,7 +752,7 @@ Partial Public Class usrViewGeneric
             For Each row In rows
                 ' This sets the expanded states of 
                 ' group rows in tree level 1 of the GridEX. 
-                If row.RowType = RowType.GroupTotalRow Then
+                If row.RowType = RowType.GroupHeader Then
                     If state.ContainsKey(row.GroupCaption) Then
                         state(row.GroupCaption) = row.Expanded
                     Else
