@@ -367,6 +367,8 @@ Partial Public Class usrViewGeneric
                             selection = odesigner.ShowDialog(ParentForm)
                         End Using
                     End If
+                    prefChart.Dispose()
+                    prefPivot.Dispose()
                     IsWindowsTouchScroll = True
                     Try
                         ' Color rules are reloaded after every designer result, before the OK and
@@ -467,7 +469,7 @@ Partial Public Class usrViewGeneric
 
     ''' <summary>
     ''' At least one group is required. Without one, the user may open Group By, but the method
-    ''' still exits without expanding, and errors are silently ignored.
+    ''' still exits without expanding. Errors are logged.
     ''' </summary>
     Private Sub ExpandRows()
         Try
@@ -485,6 +487,7 @@ Partial Public Class usrViewGeneric
                 usrGridExGeneric.GridEX.ExpandCards()
             End If
         Catch ex As Exception
+            LogError.Write(ex, "ExpandRows")
         End Try
     End Sub
     ''' <summary>

@@ -629,6 +629,7 @@ Partial Public Class usrViewGeneric
                 Me.usrGridExGeneric.GridEX.ExpandCards()
             End If
         Catch ex As System.Exception
+            LogError.Write(ex, "ExpandRows")
         End Try
     End Sub
 

@@ -104,7 +104,8 @@ Partial Public Class usrViewGeneric
             RemoveHostAppplicationHandlers()
             ' LoadingRow is detached while the designer edits the grid and reattached on OK or
             ' Cancel, each time before RefreshList, so rows loaded by that refresh get the
-            ' handler again. On an error the outer handler reattaches it.
+            ' handler again. On an error the outer handler reattaches it, and without a session
+            ' the Else below does.
             RemoveHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
             handlersDetached = True
             ' The session may have dropped while the view stayed open. The stored password is
@@ -156,7 +157,10 @@ Partial Public Class usrViewGeneric
 
                 Dim oRes As DialogResult = DialogResult.Cancel
                 oRes = frm.ShowDialog(ParentForm)
+                RemoveHandler frmDesigner.VirtualModeSwitchEvent, AddressOf Me.frmDesigner_VirtualModeSwitchEvent
                 frm.Dispose()
+                NewChart.Dispose()
+                NewPivot.Dispose()
                 ' This lets pending window messages run after the dialog closes and before the
                 ' view is rebuilt.
                 Application.DoEvents()
@@ -187,11 +191,14 @@ Partial Public Class usrViewGeneric
 
                     MyClass.RefreshList()
                 End If
+            Else
+                AddHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
             End If
 
             AddHostAppplicationHandlers()
         Catch ex As Exception
             LogError.Write(ex, "OpenGridExDesigner")
+            RemoveHandler frmDesigner.VirtualModeSwitchEvent, AddressOf Me.frmDesigner_VirtualModeSwitchEvent
             If handlersDetached Then
                 AddHostAppplicationHandlers()
                 RemoveHandler Me.usrGridExGeneric.GridEX.LoadingRow, AddressOf GridEX1_LoadingRow
@@ -450,7 +457,7 @@ Partial Public Class usrViewGeneric
             End If
 
         Catch ex As Exception
-
+            LogError.Write(ex, "ExpandRows")
         End Try
     End Sub
 
