@@ -358,14 +358,15 @@ Partial Public Class usrViewGeneric
                         ' Equal compares dates only. A row at 5 Mar 09:00 and one at 5 Mar 18:00
                         ' both match a 5 Mar filter.
                         Case DataFilterCondition.Equal : bVal = Convert.ToDateTime(CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date = Convert.ToDateTime(dataFilter.Value).Date
-                        ' The other conditions compare the full row value with midnight of the
-                        ' filter date. With a filter of 5 Mar 14:30, Greater still matches a row
-                        ' at 5 Mar 09:00. Conditions not listed here select no row.
+                        ' Greater, GreaterOrEqual and Less compare the full row value with midnight
+                        ' of the filter date. With a filter of 5 Mar 14:30, Greater still matches a
+                        ' row at 5 Mar 09:00. LessOrEqual and NotEqual compare dates only, as Equal
+                        ' does. Conditions not listed here select no row.
                         Case DataFilterCondition.Greater : bVal = CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) > Convert.ToDateTime(dataFilter.Value).Date
                         Case DataFilterCondition.GreaterOrEqual : bVal = CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) >= Convert.ToDateTime(dataFilter.Value).Date
                         Case DataFilterCondition.Less : bVal = CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) < Convert.ToDateTime(dataFilter.Value).Date
-                        Case DataFilterCondition.LessOrEqual : bVal = CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) <= Convert.ToDateTime(dataFilter.Value).Date
-                        Case DataFilterCondition.NotEqual : bVal = CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) <> Convert.ToDateTime(dataFilter.Value).Date
+                        Case DataFilterCondition.LessOrEqual : bVal = Convert.ToDateTime(CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date <= Convert.ToDateTime(dataFilter.Value).Date
+                        Case DataFilterCondition.NotEqual : bVal = Convert.ToDateTime(CType(getRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date <> Convert.ToDateTime(dataFilter.Value).Date
                     End Select
                     If bVal Then
                         usrGridExGeneric.GridEX.SelectedItems.Add(intRow)

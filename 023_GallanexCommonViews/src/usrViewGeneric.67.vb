@@ -287,7 +287,7 @@ Partial Public Class usrViewGeneric
     Public Sub FilterPanelOpenAndSet(ByVal FieldName As String, ByVal val As String)
         Try
             ' Both conditions and the filter-row cells are cleared before FindNow, so the search
-            ' starts from an unfiltered grid. Exceptions here are not logged.
+            ' starts from an unfiltered grid. Exceptions here are logged.
             Me.usrGridExGeneric.GridEX.RootTable.FilterCondition = Nothing
 
             If FilterEditorJanus.FilterCondition IsNot Nothing Then
@@ -299,6 +299,7 @@ Partial Public Class usrViewGeneric
             FilterPanelUpdate(True)
 
         Catch ex As Exception
+            LogError.Write(ex, "FilterPanelOpenAndSet")
         End Try
     End Sub
 

@@ -48,10 +48,10 @@ Partial Public Class usrViewGeneric
 
                     Select Case condtion
                         Case DevExpress.XtraCharts.DataFilterCondition.Equal
-                            ' Equal compares calendar dates only, dropping the time on both sides.
-                            ' The other conditions compare the raw cell value with midnight of the
-                            ' chosen date. So a cell at 10:30 on the chosen day counts as Greater,
-                            ' but not as LessOrEqual.
+                            ' Equal, LessOrEqual and NotEqual compare calendar dates only, dropping
+                            ' the time on both sides. The other conditions compare the raw cell value
+                            ' with midnight of the chosen date. So a cell at 10:30 on the chosen day
+                            ' counts as Greater.
                             bIsValid = Convert.ToDateTime(CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date = (Convert.ToDateTime(dataFilter.Value).Date)
                         Case DevExpress.XtraCharts.DataFilterCondition.Greater
                             bIsValid = CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) > (Convert.ToDateTime(dataFilter.Value).Date)
@@ -60,9 +60,9 @@ Partial Public Class usrViewGeneric
                         Case DevExpress.XtraCharts.DataFilterCondition.Less
                             bIsValid = CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) < (Convert.ToDateTime(dataFilter.Value).Date)
                         Case DevExpress.XtraCharts.DataFilterCondition.LessOrEqual
-                            bIsValid = CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) <= Convert.ToDateTime(dataFilter.Value).Date
+                            bIsValid = Convert.ToDateTime(CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date <= Convert.ToDateTime(dataFilter.Value).Date
                         Case DevExpress.XtraCharts.DataFilterCondition.NotEqual
-                            bIsValid = CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName) <> Convert.ToDateTime(dataFilter.Value).Date
+                            bIsValid = Convert.ToDateTime(CType(grdRow.DataRow.row, DataRow).Item(dataFilter.ColumnName)).Date <> Convert.ToDateTime(dataFilter.Value).Date
 
                     End Select
                     If bIsValid Then usrGridExGeneric.GridEX.SelectedItems.Add(i)
@@ -229,7 +229,7 @@ Partial Public Class usrViewGeneric
 
 #Region "--Filters--"
     Private Sub mnuFilter_Popup(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
-        If usrGridExGeneric.GridEX.FilterMode = Janus.Windows.GridEX.FilterMode.Manual Then
+        If usrGridExGeneric.GridEX.FilterMode = Janus.Windows.GridEX.FilterMode.Automatic Then
             mnuQueryFilterRow.Checked = True
         Else
             mnuQueryFilterRow.Checked = False
@@ -402,7 +402,7 @@ Partial Public Class usrViewGeneric
             usrGridExGeneric.FindNow(FieldName, val)
             FilterPanelUpdate(True)
         Catch ex As Exception
-
+            LogError.Write(ex, "FilterPanelOpenAndSet")
         End Try
     End Sub
     Friend Sub FilterPanelUpdate(ByVal isVisible As Boolean)
