@@ -65,6 +65,7 @@ Partial Public Class usrViewGeneric
                 Next
                 RefreshList()
             End If
+            sfrm.Dispose()
         Catch exp As Exception
             LogError.Write(exp, "OpenSort")
         End Try
@@ -115,6 +116,7 @@ Partial Public Class usrViewGeneric
 
                 Case DialogResult.Cancel
             End Select
+            grpfrm.Dispose()
         Catch exp As Exception
             LogError.Write(exp, "OpenGroupBy")
         End Try

@@ -567,6 +567,7 @@ Partial Public Class usrViewGeneric
         Else
             AddHostAppplicationHandlers()
         End If
+        newfrmsort.Dispose()
 
     End Sub
 

@@ -39,6 +39,7 @@ Partial Public Class usrViewGeneric
         Else
             AddHostAppplicationHandlers()
         End If
+        GroupByform.Dispose()
     End Sub
 
     Private Sub mnuSelectAll_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuSelectAll.Click
@@ -47,14 +48,14 @@ Partial Public Class usrViewGeneric
         Dim sTag As String = sender.tag.ToString.ToUpper
         Select Case sTag
             Case "GridEX_Queries".ToUpper
-                For Each aRow As DataRow In oDSColorsRule.Tables("Rules").Rows
+                For Each aRow As DataRow In oDSQueries.Tables("Rules").Rows
                     ' Enable flags are stored as the strings "TRUE"/"FALSE", not Booleans; the
                     ' filter code compares these strings.
                     aRow("isEnabled") = "TRUE"
                 Next
                 ' The schema is written with the data so the file reloads with the same table and
                 ' column types.
-                oDSColorsRule.WriteXml(PreferencesEntity.ColorRulesFileName, XmlWriteMode.WriteSchema)
+                oDSQueries.WriteXml(PreferencesEntity.QueriesFileName, XmlWriteMode.WriteSchema)
                 RefreshList()
             Case "GridEX_ColorRules".ToUpper
                 For Each aRow As DataRow In oDSColorsRule.Tables("Rules").Rows
@@ -105,10 +106,10 @@ Partial Public Class usrViewGeneric
         Dim sTag As String = sender.tag.ToString.ToUpper
         Select Case sTag
             Case "GridEX_Queries".ToUpper
-                For Each aRow As DataRow In oDSColorsRule.Tables("Rules").Rows
+                For Each aRow As DataRow In oDSQueries.Tables("Rules").Rows
                     aRow("isEnabled") = "FALSE"
                 Next
-                oDSColorsRule.WriteXml(PreferencesEntity.ColorRulesFileName, XmlWriteMode.WriteSchema)
+                oDSQueries.WriteXml(PreferencesEntity.QueriesFileName, XmlWriteMode.WriteSchema)
                 RefreshList()
             Case "GridEX_ColorRules".ToUpper
                 For Each aRow As DataRow In oDSColorsRule.Tables("Rules").Rows

@@ -176,6 +176,7 @@ Partial Public Class usrViewGeneric
                 RefreshList()
 
             End If
+            GridEXSort.Dispose()
 
         Catch e As Exception
             LogError.Write(e, "OpenSort")
@@ -220,6 +221,7 @@ Partial Public Class usrViewGeneric
                 End Select
 
             End With
+            GridEXGroupBy.Dispose()
 
         Catch e As Exception
             LogError.Write(e, "OpenGroupBy")
@@ -243,13 +245,13 @@ Partial Public Class usrViewGeneric
                 Case "GridEX_Queries".ToUpper
 
                     ' isEnabled is stored as the text "TRUE" or "FALSE", not as a Boolean.
-                    For Each drRow As DataRow In dsColorsRule.Tables("Rules").Rows
+                    For Each drRow As DataRow In dsQueries.Tables("Rules").Rows
                         drRow("isEnabled") = "TRUE"
                     Next
 
                     ' The schema is written with the data so the file reloads with the same column
                     ' types.
-                    dsColorsRule.WriteXml(PreferencesEntity.ColorRulesFileName, XmlWriteMode.WriteSchema)
+                    dsQueries.WriteXml(PreferencesEntity.QueriesFileName, XmlWriteMode.WriteSchema)
 
                     RefreshList()
 
@@ -316,11 +318,11 @@ Partial Public Class usrViewGeneric
 
                 Case "GridEX_Queries".ToUpper
 
-                    For Each drRow As DataRow In dsColorsRule.Tables("Rules").Rows
+                    For Each drRow As DataRow In dsQueries.Tables("Rules").Rows
                         drRow("isEnabled") = "FALSE"
                     Next
 
-                    dsColorsRule.WriteXml(PreferencesEntity.ColorRulesFileName, XmlWriteMode.WriteSchema)
+                    dsQueries.WriteXml(PreferencesEntity.QueriesFileName, XmlWriteMode.WriteSchema)
 
                     RefreshList()
 
