@@ -89,13 +89,13 @@ Public Class frmAboutImpactCalendarOptions
             Next
             Dim intCurrentForm As Integer = 0
             Dim di As IO.DirectoryInfo = New IO.DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityName)
-            Dim aryFi As IO.FileInfo() = di.GetFiles("*.dly")
+            Dim aryFi As IO.FileInfo() = If(di.Exists, di.GetFiles("*.dly"), New IO.FileInfo() {})
             Dim fi As IO.FileInfo
             For Each fi In aryFi
                 cboDataEntry.Items.Add(fi.Name)
                 ' File names match case-insensitively; if none matches, the first form found stays
                 ' selected.
-                If fi.Name.ToUpper = drEntity("CalendarDataEntryForm").ToUpper Then
+                If fi.Name.ToUpper = drEntity("CalendarDataEntryForm").ToString.ToUpper Then
                     intCurrentForm = cboDataEntry.Items.Count - 1
                 End If
             Next

@@ -83,18 +83,19 @@ Partial Public Class frmDesignerCal
 
 			' Defaults to the first layout when the saved name is not found.
 			Dim intIndex As Int32 = 0
-			' A missing folder makes GetFiles throw, and the catch below then skips every later
-			' preselection.
+			' A missing folder leaves the layout list empty.
 			Dim dirDataEntry As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" + EntityName)
-			For Each fInfoFile As FileInfo In dirDataEntry.GetFiles("*.dly")
+			If dirDataEntry.Exists Then
+				For Each fInfoFile As FileInfo In dirDataEntry.GetFiles("*.dly")
 
-				cboDataEntry.Items.Add(fInfoFile.Name)
+					cboDataEntry.Items.Add(fInfoFile.Name)
 
-				' Names are compared without case, and the last match wins.
-				If fInfoFile.Name.ToUpper = drEntityProject("CalendarDataEntryForm").ToUpper Then
-					intIndex = Me.cboDataEntry.Items.Count - 1
-				End If
-			Next
+					' Names are compared without case, and the last match wins.
+					If fInfoFile.Name.ToUpper = drEntityProject("CalendarDataEntryForm").ToString.ToUpper Then
+						intIndex = Me.cboDataEntry.Items.Count - 1
+					End If
+				Next
+			End If
 			' With no .dly files no layout is selected.
 			If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intIndex
 

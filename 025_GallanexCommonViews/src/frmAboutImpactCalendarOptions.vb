@@ -113,12 +113,13 @@ Public Class frmAboutImpactCalendarOptions
 
             'populate the data-entry form drop down
             Dim intSelection As Integer = 0
-            ' Only .dly files in this entity's folder under the workgroup path are listed. A
-            ' missing folder throws here, which skips every later sort and selection step.
-            For Each objFile As FileInfo In New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString() + "\Gallanex\Toolkit\" + EntityName).GetFiles("*.dly")
+            ' Only .dly files in this entity's folder under the workgroup path are listed; a
+            ' missing folder lists none.
+            Dim diLayouts As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString() + "\Gallanex\Toolkit\" + EntityName)
+            For Each objFile As FileInfo In If(diLayouts.Exists, diLayouts.GetFiles("*.dly"), New FileInfo() {})
                 cboDataEntry.Items.Add(objFile.Name)
                 'update the selected index if match is found
-                If objFile.Name.ToUpper = drEntity("CalendarDataEntryForm").ToUpper Then
+                If objFile.Name.ToUpper = drEntity("CalendarDataEntryForm").ToString.ToUpper Then
                     ' The match ignores case. With no match, the first file stays selected.
                     intSelection = cboDataEntry.Items.Count - 1
                 End If

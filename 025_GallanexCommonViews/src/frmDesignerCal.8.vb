@@ -99,16 +99,18 @@ Partial Public Class frmDesignerCal
             Next
             ' If no file matches the saved form name, the first file listed is selected.
             Dim intLoadDefault As Integer = 0
-            ' The layouts live per entity under the workgroup folder. A missing folder makes this
-            ' throw, and then no saved choice gets selected; with no .dly files no layout is
-            ' selected.
-            For Each fi As FileInfo In (New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" & EntityName)).GetFiles("*.dly")
-                cboDataEntry.Items.Add(fi.Name)
-                ' File names are compared without regard to case.
-                If (fi.Name.ToUpper = drEntityProject.Item("CalendarDataEntryForm").ToUpper) Then
-                    intLoadDefault = cboDataEntry.Items.Count - 1
-                End If
-            Next
+            ' The layouts live per entity under the workgroup folder. A missing folder, or one
+            ' without .dly files, leaves the layout list empty with nothing selected.
+            Dim diLayouts As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" & EntityName)
+            If diLayouts.Exists Then
+                For Each fi As FileInfo In diLayouts.GetFiles("*.dly")
+                    cboDataEntry.Items.Add(fi.Name)
+                    ' File names are compared without regard to case.
+                    If (fi.Name.ToUpper = drEntityProject.Item("CalendarDataEntryForm").ToString.ToUpper) Then
+                        intLoadDefault = cboDataEntry.Items.Count - 1
+                    End If
+                Next
+            End If
             If cboDataEntry.Items.Count > 0 Then cboDataEntry.SelectedIndex = intLoadDefault
             ' The layout list is never sorted, so the index chosen above still points at the
             ' same file.
