@@ -289,7 +289,7 @@ Partial Public Class usrViewGeneric
                         ElseIf item.Operator = OperatorEnum.GreaterThan Then
                             Select Case (col.ToUpper)
                                 Case "TODAY"
-                                    temp = columnName & " > '" & Now.Date.ToString("yyyy/MM/dd") & "'"
+                                    temp = columnName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
 
                                 Case Else
                                     If IsDate(item.Value) Then
@@ -328,11 +328,11 @@ Partial Public Class usrViewGeneric
                         ElseIf item.Operator = OperatorEnum.OnOrBefore Then
                             Select Case (col.ToUpper)
                                 Case "TODAY"
-                                    temp = "(" + columnName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
+                                    temp = "(" + columnName & " < '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "')"
 
                                 Case Else
                                     If IsDate(item.Value) Then
-                                        temp = "(" + columnName & "<='" & Date.Parse(item.Value.ToString()).ToString("yyyy/MM/dd") & "')"
+                                        temp = "(" + columnName & "<'" & Date.Parse(item.Value.ToString()).AddDays(1).ToString("yyyy/MM/dd") & "')"
                                     Else
                                         temp = "(" + columnName + "<='" + item.Value.ToString().Replace("'", "''") + "')"
                                     End If
@@ -350,7 +350,7 @@ Partial Public Class usrViewGeneric
                         ElseIf item.Operator = OperatorEnum.LessThanOrEqualTo Then
                             Select Case (col.ToUpper)
                                 Case "TODAY"
-                                    temp = columnName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
+                                    temp = columnName & " < '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
                                 Case Else
                                     temp = columnName & " < '" & Date.Parse(item.Value.ToString()).AddDays(1).ToString("yyyy/MM/dd") & "'"
                             End Select

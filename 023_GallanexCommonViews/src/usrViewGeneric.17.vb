@@ -271,7 +271,7 @@ Partial Public Class usrViewGeneric
 
                             Select Case s1.ToUpper
                                 Case "TODAY"
-                                    sCurrentCritText = colName & " > '" & Now.Date.ToString("yyyy/MM/dd") & "'"
+                                    sCurrentCritText = colName & " >= '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
 
                                 Case Else
                                     If IsDate(c.Value) Then
@@ -309,10 +309,10 @@ Partial Public Class usrViewGeneric
                         ElseIf c.Operator = CType(11, OperatorEnum) Then
                             Select Case s1.ToUpper
                                 Case "TODAY"
-                                    sCurrentCritText = "(" & colName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "')"
+                                    sCurrentCritText = "(" & colName & " < '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "')"
                                 Case Else
                                     If IsDate(c.Value) Then
-                                        sCurrentCritText = "(" & colName & "<='" & Date.Parse(c.Value.ToString).ToString("yyyy/MM/dd") & "')"
+                                        sCurrentCritText = "(" & colName & "<'" & Date.Parse(c.Value.ToString).AddDays(1).ToString("yyyy/MM/dd") & "')"
                                     Else
                                         sCurrentCritText = "(" & colName & "<='" & c.Value.ToString.Replace("'", "''") & "')"
                                     End If
@@ -330,7 +330,7 @@ Partial Public Class usrViewGeneric
                         ElseIf c.Operator = CType(8, OperatorEnum) Then
                             Select Case s1.ToUpper
                                 Case "TODAY"
-                                    sCurrentCritText = colName & " <= '" & Now.Date.ToString("yyyy/MM/dd") & "'"
+                                    sCurrentCritText = colName & " < '" & Now.Date.AddDays(1).ToString("yyyy/MM/dd") & "'"
                                 Case Else
                                     sCurrentCritText = colName & " < '" & Date.Parse(c.Value.ToString).AddDays(1).ToString("yyyy/MM/dd") & "'"
                             End Select

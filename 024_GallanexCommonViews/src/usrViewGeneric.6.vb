@@ -120,7 +120,7 @@ Partial Public Class usrViewGeneric
                         ElseIf crit.Operator = CType(5, OperatorEnum) Then
                             Select Case sValue.ToUpper
                                 Case "TODAY"
-                                    sCriteria = sField & " > '" & Now.Date.ToShortDateString & "'"
+                                    sCriteria = sField & " >= '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & " >= '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
@@ -141,9 +141,9 @@ Partial Public Class usrViewGeneric
                         ElseIf crit.Operator = CType(11, OperatorEnum) Then
                             Select Case sValue.ToUpper
                                 Case "TODAY"
-                                    sCriteria = sField & " <= '" & Now.Date.ToShortDateString & "'"
+                                    sCriteria = sField & " < '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
-                                    sCriteria = sField & " <= '" & DateTime.Parse(crit.Value.ToString).ToShortDateString & "'"
+                                    sCriteria = sField & " < '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf crit.Operator = CType(7, OperatorEnum) Then
                             Select Case sValue.ToUpper
@@ -155,7 +155,7 @@ Partial Public Class usrViewGeneric
                         ElseIf crit.Operator = CType(8, OperatorEnum) Then
                             Select Case sValue.ToUpper
                                 Case "TODAY"
-                                    sCriteria = sField & " <= '" & Now.Date.ToShortDateString & "'"
+                                    sCriteria = sField & " < '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
                                     sCriteria = sField & " < '" & DateTime.Parse(crit.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select

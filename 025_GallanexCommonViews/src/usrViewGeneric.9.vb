@@ -143,9 +143,9 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.After Then
                             Select Case valueString.ToUpper
                                 Case "TODAY"
-                                    stroneCriteria = strName & " > '" & Now.Date.ToShortDateString & "'"
+                                    stroneCriteria = strName & " >= '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
-                                    stroneCriteria = strName & " > '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
+                                    stroneCriteria = strName & " >= '" & Date.Parse(ctr.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.GreaterThanOrEqual Then
                             Select Case valueString.ToUpper
@@ -164,7 +164,7 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.LessThanOrEqual Then
                             Select Case valueString.ToUpper
                                 Case "TODAY"
-                                    stroneCriteria = strName & " <= '" & Now.Date.ToShortDateString & "'"
+                                    stroneCriteria = strName & " < '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
                                     stroneCriteria = strName & " < '" & Date.Parse(ctr.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
@@ -178,9 +178,9 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.OnOrBefore Then
                             Select Case valueString.ToUpper
                                 Case "TODAY"
-                                    stroneCriteria = strName & " <= '" & Now.Date.ToShortDateString & "'"
+                                    stroneCriteria = strName & " < '" & Now.Date.AddDays(1).ToShortDateString & "'"
                                 Case Else
-                                    stroneCriteria = strName & " <= '" & Date.Parse(ctr.Value.ToString).ToShortDateString & "'"
+                                    stroneCriteria = strName & " < '" & Date.Parse(ctr.Value.ToString).AddDays(1).ToShortDateString & "'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Between Then
                             Select Case ctr.Value.ToString.ToUpper
@@ -237,7 +237,7 @@ Partial Public Class usrViewGeneric
                         If ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Starting_with Then
                             Select Case DBFieldType
                                 Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " = '" + valueString.Replace("'", "''") + "'"
+                                    stroneCriteria = strName + " like '" + valueString.Replace("'", "''") + "%'"
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
@@ -248,7 +248,7 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.EndingWith Then
                             Select Case DBFieldType
                                 Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " = '" + valueString.Replace("'", "''") + "'"
+                                    stroneCriteria = strName + " like '%" + valueString.Replace("'", "''") + "'"
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
@@ -279,13 +279,13 @@ Partial Public Class usrViewGeneric
                                     stroneCriteria = strName + " not like '%" + valueString.Replace("'", "''") + "%'"
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Containing_the_text Then
-                            stroneCriteria = strName & "='" & valueString.Replace("'", "''") & "'"
+                            stroneCriteria = strName & " like '%" & valueString.Replace("'", "''") & "%'"
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.DoesNotContainTheText Then
                             stroneCriteria = strName & " <> '" & valueString.Replace("'", "''") & "' "
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.After Then
                             Select Case DBFieldType
                                 Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " = '" + valueString.Replace("'", "''") + "'"
+                                    stroneCriteria = strName + " > '" + valueString.Replace("'", "''") + "'"
                                 Case Else
                                     stroneCriteria = strName + " > '" + valueString.Replace("'", "''") + "'"
                             End Select
@@ -319,7 +319,7 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Between Then
                             Select Case DBFieldType
                                 Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " = '" + valueString.Replace("'", "''") + "'"
+                                    stroneCriteria = strName + " >= '" + valueString.Replace("'", "''") + "' AND  " + strName + " <= '" + valueString2.Replace("'", "''") + "'"
                                 Case Else
                                     ' Both ends are inclusive. valueString2 is trimmed and is
                                     ' empty when Value2 is Nothing, which gives <= ''.
