@@ -552,8 +552,8 @@ Public Class frmFilterCalendar
     Private Sub UiBtnSaveFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSaveFilter.Click
         Try
             If ApplyFilterCondition() Then
-                ' Saving is refused when the applied condition has no nested conditions.
-                If Schedule.FilterConditionApplied.Conditions.Count = 0 Then
+                ' Saving is refused when the applied condition has no field.
+                If Schedule.FilterConditionApplied.Field Is Nothing Then
                     MessageBox.Show("No current filter conditions are applied.", "I-Calendar", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Else
 
@@ -569,9 +569,8 @@ Public Class frmFilterCalendar
                             ' Only the root condition's field and values are written. Conditions
                             ' added with AddCondition are not stored in the rule.
                             dr.Item("Column2") = Schedule.FilterCondition.FilterCondition.Field.DataMember
-                            ' The operator and format values are fixed and are not taken from the
-                            ' dialog.
-                            dr.Item("ConditionOperator") = 8
+                            ' The format values are fixed and are not taken from the dialog.
+                            dr.Item("ConditionOperator") = CInt(Schedule.FilterCondition.FilterCondition.ConditionOperator)
                             dr.Item("isEnabled") = True
                             dr.Item("FormatStyle_Appearance") = "Empty"
                             dr.Item("FormatStyle_BackColor") = "-8323200"

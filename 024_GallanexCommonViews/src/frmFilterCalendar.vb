@@ -672,9 +672,9 @@ Public Class frmFilterCalendar
             If ApplyFilterCondition() Then
 
 
-                ' Only an applied condition with child conditions is saved; a lone condition gets
-                ' this error.
-                If Me.m_Schedule.FilterConditionApplied.Conditions.Count = 0 Then
+                ' Only an applied condition with a field is saved; an empty condition gets this
+                ' error.
+                If Me.m_Schedule.FilterConditionApplied.Field Is Nothing Then
 
                     System.Windows.Forms.MessageBox.Show("No current filter conditions are applied.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 
@@ -694,7 +694,7 @@ Public Class frmFilterCalendar
                             Dim dr1 As DataRow = StandardDT.NewRow()
                             dr1.Item("AllowMerge") = True
                             dr1.Item("Column2") = Me.m_Schedule.FilterCondition.FilterCondition.Field.DataMember
-                            dr1.Item("ConditionOperator") = 8
+                            dr1.Item("ConditionOperator") = CInt(Me.m_Schedule.FilterCondition.FilterCondition.ConditionOperator)
                             dr1.Item("isEnabled") = True
                             dr1.Item("FormatStyle_Appearance") = "Empty"
 

@@ -124,7 +124,7 @@ Public Class frmFilterCalendar
             ' ApplyFilterCondition tags static filters with "STATIC:" text in Value2 and puts the
             ' chosen name in Value1, so Value2 tells a static filter from a plain field condition.
             If Not m_Schedule.FilterConditionApplied Is Nothing Then
-                If m_Schedule.FilterConditionApplied.Value2.ToString.Substring(0, 6).ToUpper = "STATIC" Then
+                If m_Schedule.FilterConditionApplied.Value2.ToString.ToUpper.StartsWith("STATIC", StringComparison.Ordinal) Then
                     ' Each recognised static kind clears this flag again. The field, operator and
                     ' values below are restored from the nested field condition of a recognised
                     ' static filter.
@@ -843,7 +843,7 @@ Public Class frmFilterCalendar
             ' ApplyFilterCondition also sets the filter on the schedule. The filter stays applied
             ' even if the user then cancels naming it.
             If ApplyFilterCondition() Then
-                If m_Schedule.FilterConditionApplied.Conditions.Count = 0 Then
+                If m_Schedule.FilterConditionApplied.Field Is Nothing Then
                     MessageBox.Show("No current filter conditions are applied.", "Impact - Calendar View Plus", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Exit Sub
                 End If
@@ -869,7 +869,7 @@ Public Class frmFilterCalendar
                         ' Only the top-level condition's field and values are written. Conditions
                         ' joined with AddCondition are not stored in the row.
                         oDataRow("Column2") = m_Schedule.FilterCondition.FilterCondition.Field.DataMember
-                        oDataRow("ConditionOperator") = 8
+                        oDataRow("ConditionOperator") = CInt(m_Schedule.FilterCondition.FilterCondition.ConditionOperator)
                         oDataRow("isEnabled") = True
                         oDataRow("FormatStyle_Appearance") = "Empty"
                         oDataRow("FormatStyle_BackColor") = "-8323200"
