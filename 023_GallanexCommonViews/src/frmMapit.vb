@@ -423,7 +423,7 @@ Public Class frmMapit
             If url.EndsWith(",+") Then
                 url = url.Substring(0, url.Length - 2)
             End If
-            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", url))
+            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", url.Replace("#", "%23").Replace("&", "%26")))
             Return True
         Catch ex As Exception
             ' Navigation errors are shown to the user here, while errors in data loading elsewhere

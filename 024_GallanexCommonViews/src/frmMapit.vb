@@ -392,7 +392,7 @@ Public Class frmMapit
             End If
 
 
-            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", strAddress))
+            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", strAddress.Replace("#", "%23").Replace("&", "%26")))
             b = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Unable to Retrieve Map")
@@ -559,7 +559,7 @@ Public Class frmMapit
             ''Set the title of open file dialog
             Dim ofd As OpenFileDialog = New OpenFileDialog()
             ofd.Filter = "HTML Files (*.htm)|*.htm|HTML Files (*.html)|*.html|TextFiles(*.txt)|*.txt|" & _
-            "Gif Files (*.gif)|*.gif|JPEG Files (*.jpg)|*.jpeg|PNG Files (*.png)|*.png|" & _
+            "Gif Files (*.gif)|*.gif|JPEG Files (*.jpg)|*.jpg;*.jpeg|PNG Files (*.png)|*.png|" & _
             "Art Files (*.art)|*.art|AU Fles (*.au)|*.au|AIFF Files (*.aif|*.aiff|" & _
             "XBM Files (*.xbm)|*.xbm|All Files (*.*)|*.*"
             ofd.Title = "Open File"

@@ -429,7 +429,7 @@ Public Class frmMapit
                 esString = esString.Substring(0, esString.Length - 2)
             End If
 
-            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", esString))
+            WebBrowser1.Navigate(String.Format("http://maps.google.com/maps?q={0}", esString.Replace("#", "%23").Replace("&", "%26")))
             bSuccess = True
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Unable to Retrieve Map")
@@ -612,7 +612,7 @@ Public Class frmMapit
             Dim objOpen As New OpenFileDialog
             objOpen.Filter = "HTML Files (*.htm)|*.htm|HTML Files " _
               & "(*.html)|*.html|TextFiles(*.txt)|*.txt|Gif Files " _
-              & "(*.gif)|*.gif|JPEG Files (*.jpg)|*.jpeg|PNG Files " _
+              & "(*.gif)|*.gif|JPEG Files (*.jpg)|*.jpg;*.jpeg|PNG Files " _
               & "(*.png)|*.png|Art Files (*.art)|*.art|AU Fles " _
               & "(*.au)|*.au|AIFF Files (*.aif|*.aiff|XBM Files" _
               & " (*.xbm)|*.xbm|All Files (*.*)|*.*"
