@@ -570,10 +570,11 @@ Public Class frmRecordHistory
 
          'Create new history on disk
          If lAddingNew Then
+            Dim startDate As Date = CalcboDate.Value.Date + CalcboTime.Value.TimeOfDay
             Dim newHistory As Act.Framework.Histories.History = _
-               HostFramework.Histories.CreateHistory(cContactList, Nothing, cCompanyList, Guid.Empty, _
+               HostFramework.Histories.CreateHistory(cContactList, Nothing, HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany), Guid.Empty, _
                CType(cboResults.SelectedItem, HistoryType), _
-               False, DateTime.Now, DateTime.Now, regarding, details, attach)
+               False, startDate, startDate + TotalTimeSpan, regarding, details, attach)
 
             newHistory.Update()
             Return True
@@ -784,7 +785,9 @@ Public Class frmRecordHistory
    End Sub
 
    Private Sub uiBtnOKCompany_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOKCompany.Click
-      TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+      If Timer1.Enabled Then
+         TotalTimeSpan = TotalTimeSpan.Add(Date.Now.Subtract(StartTime))
+      End If
       If AddHistoryToCompany() Then
          Me.DialogResult = Windows.Forms.DialogResult.OK
          Me.Close()

@@ -508,10 +508,9 @@ Public Class frmRecordHistory
     End Function
 
     ''' <summary>
-    ''' New path: contacts and cCompanyList are passed, and the subject and details are the fixed
-    ''' strings shown rather than the form text. cCompanyList is set only in PopulateHistory. The
-    ''' edit path shows a message, updates only the attachment and falls through to Return False, so
-    ''' the form stays open.
+    ''' New path: contacts and the current company are passed, with the subject and details from
+    ''' the form text. The edit path shows a message, updates only the attachment and falls through
+    ''' to Return False, so the form stays open.
     ''' </summary>
     Public Function AddHistoryToCompany() As Boolean
         Try
@@ -537,7 +536,8 @@ Public Class frmRecordHistory
 
             If Me.lAddingNew Then
 
-                Dim newHist As Act.Framework.Histories.History = Me.HostFramework.Histories.CreateHistory(Me.cContactList, Nothing, cCompanyList, Nothing, Me.cboResults.SelectedItem, False, DateTime.Now, DateTime.Now, "regarding ", " details ", Attachment)
+                Dim startDate As DateTime = Me.CalcboDate.Value.Date + Me.CalcboTime.Value.TimeOfDay
+                Dim newHist As Act.Framework.Histories.History = Me.HostFramework.Histories.CreateHistory(Me.cContactList, Nothing, HostFramework.Companies.GetCompanyAsCompanyList(Me.HostApplication.ApplicationState.CurrentCompany), Nothing, Me.cboResults.SelectedItem, False, startDate, startDate + Me.TotalTimeSpan, cSubjectText, cDetailsText, Attachment)
                 newHist.Update()
                 Return True
             Else
@@ -690,7 +690,9 @@ Public Class frmRecordHistory
     End Sub
 
     Private Sub uiBtnOKCompany_Click(ByVal sender As Object, ByVal e As EventArgs) Handles uiBtnOKCompany.Click
-        Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
+        If Me.Timer1.Enabled Then
+            Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
+        End If
 
         'If the record saved successfully
         If Me.AddHistoryToCompany Then
