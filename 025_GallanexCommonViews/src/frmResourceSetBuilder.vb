@@ -222,13 +222,13 @@ Public Class frmResourceSetBuilder
             Row("SortID") = 0
         Next
 
-        ' A row is enabled when its Key appears anywhere in the pipe-joined string. New sets match
-        ' Key against resource GUIDs; edited sets match it against resource names.
+        ' A row is enabled when its Key matches a whole entry of the pipe-joined string. New sets
+        ' match Key against resource GUIDs; edited sets match it against resource names.
         For Each Row As DataRow In SelectedItems.Tables("Rules").Rows
             If AddingNew = True Then
-                Row("isEnabled") = GetGuidString.Contains(Row("Key"))
+                Row("isEnabled") = ("|" & GetGuidString()).Contains("|" & Row("Key").ToString & "|")
             Else
-                Row("isEnabled") = GetNameString.Contains(Row("Key"))
+                Row("isEnabled") = ("|" & GetNameString()).Contains("|" & Row("Key").ToString & "|")
             End If
             If Row("isEnabled") = True Then
                 If AddingNew = True Then
