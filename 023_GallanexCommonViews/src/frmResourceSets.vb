@@ -179,7 +179,7 @@ Public Class frmResourceSets
         Try
             Dim PreferenceFolder As String = String.Empty
             PreferenceFolder = PreferencesCVP.PreferenceFolderShared
-            Dim Mut As New frmDataEntryTextBox
+            Using Mut As New frmDataEntryTextBox
             Mut.label1.Text = "Enter new Resource Set name"
             Mut.Text = "Duplicate Resource Set"
             Mut.ShowDialog(Me.HostApplication)
@@ -193,6 +193,7 @@ Public Class frmResourceSets
                 IO.File.Copy(LayoutText, DuplicateLayoutName)
                 LoadList()
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "uiBtnDuplicate_Click")
         End Try

@@ -242,7 +242,7 @@ Public Class frmResourceSets
             Dim oldfile As String
             Dim NewFile As String
 
-            Dim NewDuplicate As New Utilities.frmDataEntryTextBox
+            Using NewDuplicate As New Utilities.frmDataEntryTextBox
             NewDuplicate.label1.Text = "Enter new Resource Set name"
             NewDuplicate.Text = "Duplicate Resource Set"
             NewDuplicate.ShowDialog(HostApplication)
@@ -256,6 +256,7 @@ Public Class frmResourceSets
                 System.IO.File.Copy(oldfile, NewFile)
                 LoadList()
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnDuplicate_Click")

@@ -213,7 +213,7 @@ Public Class frmResourceSets
         Try
             PreferenceFolder = String.Empty
             PreferenceFolder = PreferencesCVP.PreferenceFolderShared
-            Dim dlgNewName As New frmDataEntryTextBox
+            Using dlgNewName As New frmDataEntryTextBox
             dlgNewName.label1.Text = "Enter new Resource Set name"
             dlgNewName.Text = "Duplicate Resource Set"
             dlgNewName.ShowDialog(HostApplication)
@@ -226,6 +226,7 @@ Public Class frmResourceSets
                 File.Copy(sFile, sNewFile)
                 LoadList()
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnDuplicate_Click")
