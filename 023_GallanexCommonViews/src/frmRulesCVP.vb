@@ -115,11 +115,11 @@ Public Class frmRulesCVP
             jsgConditions.Row = -3
             AddHandler jsgConditions.SelectionChanged, AddressOf jsgConditions_SelectionChanged
             Try
-                ' A value of -1 skips restoring the row. A row number equal to RowCount still
-                ' passes this check; any error from setting the position is swallowed so the
-                ' dialog still opens.
+                ' A value of -1 skips restoring the row, and so does a row number no longer in
+                ' the list; any error from setting the position is swallowed so the dialog still
+                ' opens.
                 If m_CurrentRow <> -1 Then
-                    If Not (jsgConditions.RowCount < m_CurrentRow) Then
+                    If jsgConditions.RowCount > m_CurrentRow Then
                         jsgConditions.Row = m_CurrentRow
                     End If
                 End If

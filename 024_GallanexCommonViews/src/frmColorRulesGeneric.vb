@@ -129,7 +129,7 @@ Partial Public Class frmColorRulesGeneric
                     ' CurrentRow set to -1 means no row is restored, and FirstRow set to 0 means
                     ' no scrolling. Failures here are caught so that a stale position never stops
                     ' the dialog from opening.
-                    If Me.jsgConditions.RowCount >= Me.CurrentRow Then Me.jsgConditions.Row = Me.CurrentRow
+                    If Me.jsgConditions.RowCount > Me.CurrentRow Then Me.jsgConditions.Row = Me.CurrentRow
                 End If
 
                 If Me.FirstRow <> 0 Then

@@ -160,7 +160,7 @@ Public Class frmRulesCVP
                 ' -1 means there is no row to restore, and 0 for FirstRow means the scroll
                 ' position is left alone.
                 If Me.CurrentRow <> -1 Then
-                    If jsgConditions.RowCount >= Me.CurrentRow Then
+                    If jsgConditions.RowCount > Me.CurrentRow Then
                         jsgConditions.Row = Me.CurrentRow
                     End If
                 End If

@@ -130,7 +130,7 @@ Public Class frmRulesCVP
             ' Restore the previous selected row
             Try
                 If CurrentRow <> -1 Then
-                    If jsgConditions.RowCount >= CurrentRow Then
+                    If jsgConditions.RowCount > CurrentRow Then
                         jsgConditions.Row = CurrentRow
                     End If
                 End If
