@@ -651,7 +651,7 @@ Public Class frmSetProducts
             ' Check marks belong to the bundle being left. Clearing them keeps them from showing
             ' against the newly chosen bundle.
             ClearAllChecked()
-            uibtnBuildSet.Enabled = True
+            uibtnBuildSet.Enabled = (nSetNumber <> 0)
 
             ' Only Fire-up Open SetBuilder event if ur clickin one of the setborns
             If nSetNumber <> 0 Then

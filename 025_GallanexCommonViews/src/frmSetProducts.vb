@@ -466,7 +466,7 @@ Public Class frmSetProducts
             PreferencesEntity.SetValue("Products.SelectedSet", nSetNumber.ToString)
             Me.CurrentSetNumber = nSetNumber
             Call ClearAllChecked()
-            Me.uibtnBuildSet.Enabled = True
+            Me.uibtnBuildSet.Enabled = (nSetNumber <> 0)
 
 
             If nSetNumber <> 0 Then
