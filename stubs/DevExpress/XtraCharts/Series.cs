@@ -2,8 +2,11 @@
 // data member of its arguments, how the arguments are scaled and how values are summarised.
 namespace DevExpress.XtraCharts
 {
-    public class Series : SeriesBase
+    public class Series : SeriesBase, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
+
         public Series() { }
         public Series(string name, ViewType viewType) { Name = name; ViewType = viewType; }
 
