@@ -439,12 +439,13 @@ namespace Janus.Windows.Schedule
             get { return fields; }
         }
 
-        /// <summary>Reads the field names of the data source's list.</summary>
+        /// <summary>Reads the field names of the data source's list (the list the data member names; as the
+        /// grid's stand-in reads its list, since Mono's ListBindingHelper lacks the three-argument lookup).</summary>
         public void RetrieveFields()
         {
             fields.Clear();
             if (DataSource != null)
-                foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(DataSource, DataMember, null))
+                foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(ListBindingHelper.GetList(DataSource, DataMember)))
                     fields.Add(new ScheduleField(p.Name));
         }
     }
