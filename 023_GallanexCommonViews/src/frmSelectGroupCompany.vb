@@ -319,7 +319,7 @@ Public Class frmSelectGroupCompany
                                 Select Case df.Name
                                     Case "TBL_CONTACT.COMPANYNAME", "TBL_CONTACT.FULLNAME"
                                     Case Else
-                                        If Not HasFieldDescriptor(_Users, df.Name) Then _Users.FieldDescriptors.Add(df)
+                                        If Not frmSelectContacts.HasFieldDescriptor(_Users, df.Name) Then _Users.FieldDescriptors.Add(df)
                                 End Select
                             Next
                         Case EntityType.Groups
@@ -432,16 +432,6 @@ Public Class frmSelectGroupCompany
         End Try
 
     End Sub
-
-    ''' <summary>
-    ''' True when a descriptor with the given name is already on the list.
-    ''' </summary>
-    Private Shared Function HasFieldDescriptor(ByVal List As Act.Framework.Contacts.ContactList, ByVal Name As String) As Boolean
-        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
-            If D.Name = Name Then Return True
-        Next
-        Return False
-    End Function
 
     Private Sub GridEX_Groups_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX_Avaliable.DoubleClick
         AddGroup()

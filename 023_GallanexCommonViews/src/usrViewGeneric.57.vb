@@ -255,97 +255,35 @@ Partial Public Class usrViewGeneric
 
                         If e.KeyCode = System.Windows.Forms.Keys.D1 Or e.KeyCode = System.Windows.Forms.Keys.NumPad1 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL1"))
-                            ' Activity notifications are suspended while the whole selection is
-                            ' rescheduled and the list is refreshed. They are resumed afterwards.
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
 
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D2 Or e.KeyCode = System.Windows.Forms.Keys.NumPad2 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL2"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D3 Or e.KeyCode = System.Windows.Forms.Keys.NumPad3 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL3"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D4 Or e.KeyCode = System.Windows.Forms.Keys.NumPad4 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL4"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D5 Or e.KeyCode = System.Windows.Forms.Keys.NumPad5 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL5"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D6 Or e.KeyCode = System.Windows.Forms.Keys.NumPad6 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL6"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D7 Or e.KeyCode = System.Windows.Forms.Keys.NumPad7 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL7"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D8 Or e.KeyCode = System.Windows.Forms.Keys.NumPad8 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL8"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D9 Or e.KeyCode = System.Windows.Forms.Keys.NumPad9 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL9"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
                         ElseIf e.KeyCode = System.Windows.Forms.Keys.D0 Or e.KeyCode = System.Windows.Forms.Keys.NumPad0 Then
                             RescheduleAmount(intSecond, intMinute, intHour, intDay, intMonths, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL0"))
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
 
                         End If
                     End If
@@ -481,6 +419,21 @@ Partial Public Class usrViewGeneric
             LogError.Write(ex, "GridEX1_EndCustomEdit")
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Reschedules the selected activities by the amounts a Ctrl+digit key gives. Activity notifications are
+    ''' suspended while the whole selection is rescheduled and the list is refreshed, and resumed afterwards (also
+    ''' when either fails).
+    ''' </summary>
+    Private Sub RescheduleSelectedActivities(ByVal intSecond As Integer, ByVal intMinute As Integer, ByVal intHour As Integer, ByVal intDay As Integer, ByVal intMonths As Integer, ByVal businessDaysOnly As Boolean)
+        HostFramework.Activities.SuspendNotification()
+        Try
+            Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), intSecond, intMinute, intHour, intDay, intMonths, businessDaysOnly)
+            RefreshList()
+        Finally
+            HostFramework.Activities.ResumeNotification()
+        End Try
     End Sub
 
 End Class

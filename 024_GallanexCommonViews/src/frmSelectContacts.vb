@@ -334,7 +334,7 @@ Public Class frmSelectContacts
         End Try
     End Sub
 
-    Private Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+    Friend Shared Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
         For Each D As DBFieldDescriptor In List.FieldDescriptors
             If D.Name = Name Then Return True
         Next

@@ -290,7 +290,7 @@ Public Class frmSelectGroupCompany
                             ' time.
                             For Each _FieldDescriptor As Act.Framework.ComponentModel.DBFieldDescriptor In CType(HostFramework.Contacts, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors
                                 Dim _MutableFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = _FieldDescriptor
-                                If _MutableFieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And _MutableFieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" AndAlso Not HasFieldDescriptor(_Users, _MutableFieldDescriptor.Name) Then
+                                If _MutableFieldDescriptor.Name <> "TBL_CONTACT.COMPANYNAME" And _MutableFieldDescriptor.Name <> "TBL_CONTACT.FULLNAME" AndAlso Not frmSelectContacts.HasFieldDescriptor(_Users, _MutableFieldDescriptor.Name) Then
                                     _Users.FieldDescriptors.Add(_MutableFieldDescriptor)
                                 End If
                             Next
@@ -396,16 +396,6 @@ Public Class frmSelectGroupCompany
             LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
-
-    ''' <summary>
-    ''' True when a descriptor with the given name is already on the list.
-    ''' </summary>
-    Private Shared Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
-        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
-            If D.Name = Name Then Return True
-        Next
-        Return False
-    End Function
 
     ''' <summary>
     ''' Double-click on the left grid adds the highlighted rows. Double-click on the right grid

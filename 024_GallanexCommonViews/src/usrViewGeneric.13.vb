@@ -364,12 +364,8 @@ Partial Public Class usrViewGeneric
                                     End If
                             End Select
                         Else
-                            Try
-                                ' If the query fails, the outer handler logs it and the binding below is skipped.
-                                EntityList = EntityManager.GetCustomEntities(SortCriteriaACT, FilterCriteriaACT)
-                            Catch ex As Exception
-                                Throw
-                            End Try
+                            ' If the query fails, the outer handler logs it and the binding below is skipped.
+                            EntityList = EntityManager.GetCustomEntities(SortCriteriaACT, FilterCriteriaACT)
                         End If
                     End If
                     ' A binding source is created if none exists, so the assignment below always

@@ -303,7 +303,7 @@ Public Class frmSelectContacts : Inherits FormGallanex
         End Try
     End Sub
 
-    Private Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
+    Friend Shared Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
         For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
             If D.Name = Name Then Return True
         Next

@@ -296,7 +296,7 @@ Public Class frmSelectGroupCompany
                             ' FULLNAME and COMPANYNAME, and any other field Load already added,
                             ' are skipped.
                             For Each field As ContactFieldDescriptor In Me.HostFramework.Contacts.GetFieldDescriptors()
-                                If Not (field.Name = "TBL_CONTACT.COMPANYNAME") And Not (field.Name = "TBL_CONTACT.FULLNAME") AndAlso Not HasFieldDescriptor(_Users, field.Name) Then
+                                If Not (field.Name = "TBL_CONTACT.COMPANYNAME") And Not (field.Name = "TBL_CONTACT.FULLNAME") AndAlso Not frmSelectContacts.HasFieldDescriptor(_Users, field.Name) Then
                                     _Users.FieldDescriptors.Add(field)
                                 End If
                             Next
@@ -395,16 +395,6 @@ Public Class frmSelectGroupCompany
             LogError.Write(ex, "frmSelectGroupCompany_RefreshUI")
         End Try
     End Sub
-
-    ''' <summary>
-    ''' True when a descriptor with the given name is already on the list.
-    ''' </summary>
-    Private Shared Function HasFieldDescriptor(ByVal List As ContactList, ByVal Name As String) As Boolean
-        For Each D As Act.Framework.ComponentModel.DBFieldDescriptor In List.FieldDescriptors
-            If D.Name = Name Then Return True
-        Next
-        Return False
-    End Function
 
     ''' <summary>
     ''' A double-click adds every selected row, not just the one clicked.

@@ -687,7 +687,6 @@ Public Class usrTimeLine
     ''' </summary>
     Public Sub BindColors(ByVal aryColorRules As ArrayList)
         Dim rule As myGridEXFormatCondition
-        Dim ColorOperator As Janus.Windows.Schedule.ConditionOperator
         Try
             ' The rules are bound afresh each time, so disabled ones do not carry over.
             timeLine1.FormatConditions.Clear()
@@ -702,7 +701,7 @@ Public Class usrTimeLine
                         Dim TLFC As New Janus.Windows.TimeLine.TimeLineFormatCondition()
                         Dim TLFC2 As Janus.Windows.TimeLine.TimeLineFilterCondition
 
-                        ColorOperator = Nothing
+                        Dim ColorOperator As Janus.Windows.Schedule.ConditionOperator = Nothing
                         If rule.ConditionOperator <> Janus.Windows.GridEX.ConditionOperator.None Then
                             Select Case rule.ConditionOperator
                                 Case Janus.Windows.GridEX.ConditionOperator.BeginsWith

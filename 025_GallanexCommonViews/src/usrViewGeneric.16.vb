@@ -170,21 +170,22 @@ Partial Public Class usrViewGeneric
             Try
 
                 '
+                Dim strEntityTable As String = Me.EntityName.Replace(" ", "").ToUpper
                 If isGroupby Then
                     ' The entity ID and both parent columns are always grouped, which matches
                     ' the three fixed columns in the SELECT.
                     strSelect = "GROUP BY " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID] , " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityID], " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityName] "
+                                "[" & strEntityTable & "].[" & strEntityTable & "ID] , " & _
+                                "[" & strEntityTable & "].[ParentEntityID], " & _
+                                "[" & strEntityTable & "].[ParentEntityName] "
                 Else
                     ' The ID alias joins the entity name as written with the upper-cased name
                     ' plus "ID". The distinct step finds this column by name through
                     ' DataTable's case-insensitive column lookup.
                     strSelect = "SELECT " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[" & Me.EntityName.Replace(" ", "").ToUpper & "ID]" & " AS [" & Me.EntityName & " " & Me.EntityName.ToUpper & "ID], " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityID]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityID], " & _
-                                "[" & Me.EntityName.Replace(" ", "").ToUpper & "].[ParentEntityName]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityName]"
+                                "[" & strEntityTable & "].[" & strEntityTable & "ID]" & " AS [" & Me.EntityName & " " & Me.EntityName.ToUpper & "ID], " & _
+                                "[" & strEntityTable & "].[ParentEntityID]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityID], " & _
+                                "[" & strEntityTable & "].[ParentEntityName]" & " as [" & Me.EntityName.ToUpper & " " & "ParentEntityName]"
                 End If
                 '
                 ' Gather series from chart control

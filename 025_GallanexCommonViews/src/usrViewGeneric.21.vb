@@ -395,11 +395,6 @@ Partial Class usrViewGeneric
                             If Not HostApplication.ApplicationState.CurrentGroup Is Nothing Then
                                 EntityBindingSource.DataSource = HostApplication.ApplicationState.CurrentGroup.GetOpportunities()
                             End If
-                        ' In this case the null check is on CurrentOpportunities, the bound list.
-                        Case GallanexEnumorators.EntityTabMode.Opportunity
-                            If Not HostApplication.ApplicationState.CurrentOpportunities Is Nothing Then
-                                EntityBindingSource.DataSource = HostApplication.ApplicationState.CurrentOpportunities
-                            End If
                         Case Else
                             If Not HostApplication.ApplicationState.CurrentOpportunities Is Nothing Then
                                 EntityBindingSource.DataSource = HostApplication.ApplicationState.CurrentOpportunities
@@ -429,11 +424,7 @@ Partial Class usrViewGeneric
                         Else
                             ' A failure here is passed to the outer handler, which logs it; the
                             ' binding below is skipped.
-                            Try
-                                EntityList = EntityManager.GetCustomEntities(EntitySortCriteria, FilterCriteriaACT)
-                            Catch ex As Exception
-                                Throw
-                            End Try
+                            EntityList = EntityManager.GetCustomEntities(EntitySortCriteria, FilterCriteriaACT)
                         End If
                         ' Bound even when EntityList is Nothing.
                         EntityBindingSource.DataSource = EntityList

@@ -122,133 +122,59 @@ Partial Public Class usrViewGeneric
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL1"))
 
-                            ' Framework notifications stay suspended while the selection is
-                            ' rescheduled and the list reloads. They resume only after
-                            ' RefreshList, so the refresh runs before any notification
-                            ' arrives.
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D2 Or e.KeyCode = Keys.NumPad2 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL2"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D3 Or e.KeyCode = Keys.NumPad3 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL3"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D4 Or e.KeyCode = Keys.NumPad4 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL4"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D5 Or e.KeyCode = Keys.NumPad5 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL5"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D6 Or e.KeyCode = Keys.NumPad6 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL6"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D7 Or e.KeyCode = Keys.NumPad7 Then
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL7"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D8 Or e.KeyCode = Keys.NumPad8 Then
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL8"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D9 Or e.KeyCode = Keys.NumPad9 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL9"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         ElseIf e.KeyCode = Keys.D0 Or e.KeyCode = Keys.NumPad0 Then
 
                             RescheduleAmount(years, months, weeks, days, hours, Preferences.GetValue("TaskList.RescheduleActivitiesWithKeysCTRL0"))
 
-                            HostFramework.Activities.SuspendNotification()
-                            Try
-                                Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework,
-                                    GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
-                                RefreshList()
-                            Finally
-                                HostFramework.Activities.ResumeNotification()
-                            End Try
+                            RescheduleSelectedActivities(years, months, weeks, days, hours, isBusinessDays)
 
                         End If
 
@@ -490,6 +416,21 @@ Partial Public Class usrViewGeneric
             LogError.Write(ex, "GridEX1_EndCustomEdit")
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Reschedules the selected activities by the amounts a Ctrl+digit key gives. Framework notifications stay
+    ''' suspended while the selection is rescheduled and the list reloads, and resume after RefreshList (also when
+    ''' either fails), so the refresh runs before any notification arrives.
+    ''' </summary>
+    Private Sub RescheduleSelectedActivities(ByVal years As Int32, ByVal months As Int32, ByVal weeks As Int32, ByVal days As Int32, ByVal hours As Int32, ByVal isBusinessDays As Boolean)
+        HostFramework.Activities.SuspendNotification()
+        Try
+            Gallanex.Common.Classes.Activities.RescheduleActivities(HostFramework, GetActivityListSelected(True), years, months, weeks, days, hours, isBusinessDays)
+            RefreshList()
+        Finally
+            HostFramework.Activities.ResumeNotification()
+        End Try
     End Sub
 
 End Class

@@ -56,6 +56,7 @@ Partial Public Class usrViewGeneric
                     Next
 
                     'check to see if new SortCriteria has any duplicates in the list
+                    If newSortCriteria Is Nothing Then Continue For
                     Dim blnDuplicate As Boolean = False
                     For Each objCriteria As Global.Act.Shared.Collections.SortCriteria In colSortCriteria
                         ' Duplicates are detected by property display name, so a column named at
@@ -64,7 +65,7 @@ Partial Public Class usrViewGeneric
                             blnDuplicate = True
                         End If
                     Next
-                    If blnDuplicate = False AndAlso newSortCriteria IsNot Nothing Then colSortCriteria.Add(newSortCriteria)
+                    If blnDuplicate = False Then colSortCriteria.Add(newSortCriteria)
 
                 End If
             Next

@@ -531,8 +531,6 @@ Partial Public Class usrViewGeneric
 
         MessageBox.Show(updateCount.ToString & " record updated.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-      Else
-        If Not oProgressBar Is Nothing Then oProgressBar.Close()
       End If
 
     Catch ex As Exception

@@ -236,8 +236,6 @@ Partial Public Class usrViewGeneric
                     Case Else
                         If ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Starting_with Then
                             Select Case DBFieldType
-                                Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " like '" + valueString.Replace("'", "''") + "%'"
                                 Case ACT.Framework.Database.FieldDataType.NumberInteger,
                                     ACT.Framework.Database.FieldDataType.NumberCurrency,
                                     ACT.Framework.Database.FieldDataType.NumberDecimal
@@ -283,12 +281,7 @@ Partial Public Class usrViewGeneric
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.DoesNotContainTheText Then
                             stroneCriteria = strName & " <> '" & valueString.Replace("'", "''") & "' "
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.After Then
-                            Select Case DBFieldType
-                                Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " > '" + valueString.Replace("'", "''") + "'"
-                                Case Else
-                                    stroneCriteria = strName + " > '" + valueString.Replace("'", "''") + "'"
-                            End Select
+                            stroneCriteria = strName + " > '" + valueString.Replace("'", "''") + "'"
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.OnOrAfter Then
                             stroneCriteria = strName + " >= '" + valueString.Replace("'", "''") + "'"
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Before Then
@@ -317,14 +310,9 @@ Partial Public Class usrViewGeneric
                                     stroneCriteria = strName & " IS NOT NULL "
                             End Select
                         ElseIf ctr.Operator = ACT.Framework.Lookups.OperatorEnum.Between Then
-                            Select Case DBFieldType
-                                Case ACT.Framework.Database.FieldDataType.Text
-                                    stroneCriteria = strName + " >= '" + valueString.Replace("'", "''") + "' AND  " + strName + " <= '" + valueString2.Replace("'", "''") + "'"
-                                Case Else
-                                    ' Both ends are inclusive. valueString2 is trimmed and is
-                                    ' empty when Value2 is Nothing, which gives <= ''.
-                                    stroneCriteria = strName + " >= '" + valueString.Replace("'", "''") + "' AND  " + strName + " <= '" + valueString2.Replace("'", "''") + "'"
-                            End Select
+                            ' Both ends are inclusive. valueString2 is trimmed and is
+                            ' empty when Value2 is Nothing, which gives <= ''.
+                            stroneCriteria = strName + " >= '" + valueString.Replace("'", "''") + "' AND  " + strName + " <= '" + valueString2.Replace("'", "''") + "'"
                         End If
                 End Select
                 ' Opening brackets are put in front of the criterion and closing ones after it,

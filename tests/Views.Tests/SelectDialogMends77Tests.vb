@@ -15,14 +15,11 @@ Public Class SelectDialogMends77Tests
     ''' </summary>
     <Fact>
     Public Sub SavingAnEditedSetEnablesOnlyTheSelectedResources()
-        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        File.WriteAllText(Data, File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(SelectDialogMends77Tests).Assembly.Location), "sample.xml")).Replace("</ActDatabase>",
-            "<Resource><ID>00000000-0000-0000-0010-000000000001</ID><Name>Room</Name></Resource><Resource><ID>00000000-0000-0000-0010-000000000002</ID><Name>Room B</Name></Resource></ActDatabase>"))
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "sets-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(Folder)
-        Dim App As New Act.UI.ActApplication
-        App.Show()
-        App.Logon(Data, "Alex Reed", "")
+        Dim App As Act.UI.ActApplication = GenericViewTests.LogOn(Sub(Data As XElement) Data.Add(
+            XElement.Parse("<Resource><ID>00000000-0000-0000-0010-000000000001</ID><Name>Room</Name></Resource>"),
+            XElement.Parse("<Resource><ID>00000000-0000-0000-0010-000000000002</ID><Name>Room B</Name></Resource>")))
         Try
             Dim Resources() As Act.Framework.ActivityResources.ActivityResource = App.ActFramework.ActivityResources.GetResources()
             Using Builder As New frmResourceSetBuilder(App, App.ActFramework, Folder, False)
