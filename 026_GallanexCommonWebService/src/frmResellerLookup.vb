@@ -21,8 +21,9 @@ Public Class frmResellerLookup
 
     Public Property email As String
         Get
-            ' Reads the "email" column of the first selected grid row, not _email, so a row must
-            ' be selected before the caller reads it.
+            ' Reads the "email" column of the first selected grid row, or _email when no row
+            ' is selected.
+            If GridEX_resellers.SelectedItems.Count = 0 Then Return _email
             Return GridEX_resellers.SelectedItems(0).GetRow.DataRow("email")
         End Get
         Set(ByVal value As String)
