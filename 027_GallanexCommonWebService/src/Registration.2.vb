@@ -232,13 +232,13 @@ Partial Public Class Registration
     ''' UTF-8 encoding. Any failure, such as a missing folder or a locked file, shows a message box
     ''' and returns False.
     ''' </summary>
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Try
-            Dim objReader As StreamWriter
-            objReader = New StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As StreamWriter = New StreamWriter(FullPath)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
         Catch Ex As Exception
 

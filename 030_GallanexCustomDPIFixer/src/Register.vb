@@ -664,12 +664,13 @@ Public Class Register
     ''' Overwrites any existing file at FullPath. Returns True only when the write and the close
     ''' both succeed.
     ''' </summary>
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Try
-            Dim objReader As New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
         Catch ex As Exception
             ErrInfo = ex.Message

@@ -605,13 +605,13 @@ Partial Public Class Registration
         End Try
     End Function
 
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
-        Dim objReader As System.IO.StreamWriter
         Try
-            objReader = New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
         Catch Ex As Exception
             ErrInfo = Ex.Message

@@ -503,14 +503,15 @@ Public Class Register
 
     End Function
 
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
 
-        Dim bAns As Boolean = False, objReader As StreamWriter
+        Dim bAns As Boolean = False
         Try
 
-            objReader = New StreamWriter(FullPath, False)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As StreamWriter = New StreamWriter(FullPath, False)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
 
         Catch Ex As Exception

@@ -976,13 +976,13 @@ Partial Class Registration
     ''' <returns>Boolean Status</returns>
     Public Function SaveTextToFile(ByVal strData As String, _
                                    ByVal FullPath As String, _
-                                   Optional ByVal ErrInfo As String = "") As Boolean
+                                   Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
-        Dim objReader As StreamWriter
         Try
-            objReader = New StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As StreamWriter = New StreamWriter(FullPath)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
         Catch Ex As Exception
             ErrInfo = Ex.Message

@@ -712,12 +712,13 @@ Public Class Register
 #End Region
 
 #Region "  Misc"
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
         Try
-            Dim objReader As New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+                objReader.Close()
+            End Using
             bAns = True
         Catch Ex As Exception
             ErrInfo = Ex.Message
