@@ -128,8 +128,9 @@ Public Class AutoRefresh
     '</summary>
     Public Sub OpenAbout()
         Try
-            Dim objFromMe As New frmAboutBox(Me.Preferences)
-            objFromMe.ShowDialog(Me.HostApplication)
+            Using objFromMe As New frmAboutBox(Me.Preferences)
+                objFromMe.ShowDialog(Me.HostApplication)
+            End Using
             ' Timers are reloaded after the dialog closes so the new settings take effect at
             ' once.
             Me.LoadTimerSettings()
@@ -143,12 +144,12 @@ Public Class AutoRefresh
     'remains the same no matter what the user is doing in ACT.
     '</summary>
     Private Sub TimerRefresh_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerRefresh.Tick
+        Dim p As Cursor = Cursor.Current
         Try
             If Not HostApplication Is Nothing Then
                 ' Stopping and then restarting after the refresh makes the next interval count
                 ' from the end of this one rather than from the last tick.
                 TimerRefresh.Stop()
-                Dim p As Cursor = Cursor.Current
                 Cursor.Current = Cursors.WaitCursor
                 ' The comparison is exact and case-sensitive, so any value other than "TRUE",
                 ' including empty, skips saving.
@@ -176,7 +177,9 @@ Public Class AutoRefresh
             End If
 
         Catch ex As Exception
+            Cursor.Current = p
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            TimerRefresh.Start()
         End Try
     End Sub
 
