@@ -46,6 +46,7 @@ Public Class DPIFixer
     Public Shared ActActiveForm As System.Windows.Forms.Form
 
     Private ACTHooks As HookForms.LocalACTHook
+    Private ACTHooksUninstalled As Boolean = False
     Private Preferences As Preferences_StandAlone
 
     Private _FontDPILayout As System.Drawing.Font = Nothing
@@ -259,6 +260,12 @@ Public Class DPIFixer
         ' A separate Try, so the menu entry and view handlers are still set up when the
         ' registration step above fails.
         Try
+            ' The hook is removed at logoff, so a later logon in the same session installs it again.
+            If ACTHooksUninstalled Then
+                ACTHooks.Install()
+                ACTHooksUninstalled = False
+            End If
+
             AddMenuItem(ACT_URN_Name, AssemblyInfo.Product & "...", AddressOf OpenAbout, HostApplication, 0, True, Nothing)
 
             AddHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
@@ -290,6 +297,7 @@ Public Class DPIFixer
             RemoveMenuItem(ACT_URN_Name, HostApplication)
 
             ACTHooks.Uninstall()
+            ACTHooksUninstalled = True
 
             RemoveHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
             RemoveHandler HostApplication.ViewLoaded, AddressOf HostApplication_ViewLoaded
@@ -339,7 +347,7 @@ Public Class DPIFixer
             ' process.
             ctlACTForm = Control.FromHandle(e.Handle)
 
-            Debug.WriteLine("ACTWindowActivated " & ctlACTForm.ToString)
+            Debug.WriteLine("ACTWindowActivated " & Convert.ToString(ctlACTForm))
 
             ' Holding Ctrl and Alt while a window activates leaves that window as the host
             ' drew it.
