@@ -165,7 +165,8 @@ Partial Public NotInheritable Class frmAboutBox
     End Sub
 
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
-        Dim frm As New frmHelp
-        frm.ShowDialog()
+        Using frm As New frmHelp
+            frm.ShowDialog()
+        End Using
     End Sub
 End Class
