@@ -419,7 +419,8 @@ Public Class frmFREENagRegistration
             strImageName = "Gallanex.Common.WebService." & strName
             ' Resource names are prefixed with the namespace. A missing resource returns Nothing
             ' instead of throwing.
-            If Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strImageName) IsNot Nothing Then Return New Bitmap(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strImageName))
+            Dim resStream As System.IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strImageName)
+            If resStream IsNot Nothing Then Return New Bitmap(resStream)
             Return Nothing
         Catch ex As Exception
             Throw ex

@@ -465,8 +465,9 @@ Public Class frmNagRegistration
         Try
             Dim strOut As String = String.Empty
             strOut = "Gallanex.Common.WebService." & strName
-            If Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strOut) IsNot Nothing Then
-                Return New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strOut))
+            Dim resStream As Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strOut)
+            If resStream IsNot Nothing Then
+                Return New Bitmap(resStream)
             Else
                 Return Nothing
             End If

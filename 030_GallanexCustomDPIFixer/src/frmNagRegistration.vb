@@ -328,8 +328,9 @@ Public Class frmNagRegistration
             strPath = "Gallanex.Common.WebService." + strName
             ' Returns Nothing when no resource has this name. The name is prefixed with the
             ' namespace and must match exactly.
-            If Assembly.GetExecutingAssembly.GetManifestResourceStream(strPath) IsNot Nothing Then
-                Return New Bitmap(Assembly.GetExecutingAssembly.GetManifestResourceStream(strPath))
+            Dim resStream As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream(strPath)
+            If resStream IsNot Nothing Then
+                Return New Bitmap(resStream)
             Else
                 Return Nothing
             End If

@@ -426,8 +426,9 @@ Optional ByVal IsRequired As Boolean = True) As Boolean
         Try
             ' returns an Embedded Image
             fullName = "Gallanex.Common.WebService." & strName
-            If Not System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(fullName) Is Nothing Then
-                Return New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(fullName))
+            Dim resStream As Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(fullName)
+            If Not resStream Is Nothing Then
+                Return New Bitmap(resStream)
             Else
                 Return Nothing
             End If

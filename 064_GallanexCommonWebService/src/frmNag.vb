@@ -394,9 +394,10 @@ Public Class frmNag
             ' embedded file name exactly.
             strAsset = "Gallanex.Common.WebService." & strName
             ' A missing resource returns Nothing rather than throwing.
-            If Not System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strAsset) Is Nothing Then
+            Dim resStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strAsset)
+            If Not resStream Is Nothing Then
 
-                Return New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(strAsset))
+                Return New Bitmap(resStream)
 
             Else
                 Return Nothing
