@@ -53,6 +53,7 @@ Public Class HistoryButtons
 
     Friend Preferences As Preferences
     Friend Shared AssemblyInfo As New AssemblyInfo
+    Private MenuIcon As System.Drawing.Icon
 
     Friend Sub OnLoad(ByVal App As Act.UI.ActApplication) Implements Act.UI.IPlugin.OnLoad
         HostApplication = App
@@ -167,13 +168,19 @@ Public Class HistoryButtons
 
         ' This handler is added even when the registration block above threw, since it sits
         ' outside that Try.
+        RemoveHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
         AddHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
         'Handle UI Ready
 
         Try
             ' If CircleBlue.bmp is missing, GetHicon is called on Nothing and throws; the Catch
             ' below reports it and no menu entry is added.
-            AddMenuItem(Gallanex_URN_ViewName, "History Buttons...", AddressOf OpenAbout, HostApplication, 0, True, System.Drawing.Icon.FromHandle(GetEmbeddedBitmapTransparent("CircleBlue.bmp").GetHicon))
+            If MenuIcon Is Nothing Then
+                Using bmp As Bitmap = GetEmbeddedBitmapTransparent("CircleBlue.bmp")
+                    MenuIcon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                End Using
+            End If
+            AddMenuItem(Gallanex_URN_ViewName, "History Buttons...", AddressOf OpenAbout, HostApplication, 0, True, MenuIcon)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "AddMenuItem:Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
