@@ -279,10 +279,10 @@ Public Class frmAboutBox
             Me.Preferences.SetValue("History.Button.4.ActivityName", Me.cboTypes4.SelectedItem.ToString)
 
             'Results
-            Me.Preferences.SetValue("History.Button.1.HistoryName", Me.cboResults1.SelectedItem.ToString)
-            Me.Preferences.SetValue("History.Button.2.HistoryName", Me.cboResults2.SelectedItem.ToString)
-            Me.Preferences.SetValue("History.Button.3.HistoryName", Me.cboResults3.SelectedItem.ToString)
-            Me.Preferences.SetValue("History.Button.4.HistoryName", Me.cboResults4.SelectedItem.ToString)
+            Me.Preferences.SetValue("History.Button.1.HistoryName", Convert.ToString(Me.cboResults1.SelectedItem))
+            Me.Preferences.SetValue("History.Button.2.HistoryName", Convert.ToString(Me.cboResults2.SelectedItem))
+            Me.Preferences.SetValue("History.Button.3.HistoryName", Convert.ToString(Me.cboResults3.SelectedItem))
+            Me.Preferences.SetValue("History.Button.4.HistoryName", Convert.ToString(Me.cboResults4.SelectedItem))
 
             'Checkboxes
             Me.Preferences.SetValue("History.Button.1.OpenOnClick", Me.chkOpen1.Checked.ToString.ToUpper)
