@@ -103,8 +103,8 @@ Public Class frmRecordHistoryExtended
             cboUsers.DataSource = HostFramework.Activities.GetAvailUsers()
             cboRegarding.SelectedText = ""
             cboRegarding.Text = ""
-            ' OK adds the time since StartTime even when the timer never ran, so opening the
-            ' dialog counts as a start.
+            ' OK adds the time since StartTime while the timer runs; with AutoRunTimer the
+            ' run starts here.
             Me.StartTime = DateTime.Now
 
             If Me.Preferences.GetValue("AutoRunTimer") = "TRUE" Then
@@ -342,14 +342,15 @@ Public Class frmRecordHistoryExtended
     Private Sub UiBtnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSettings.Click
         Dim fs As New frmHistoryTimerSettings(HostApplication, HostFramework, Preferences)
         fs.ShowDialog(HostApplication)
+        fs.Dispose()
         ' Preferences are read again because the settings dialog may have changed them.
         Me.SetTimerPreferences()
     End Sub
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-        ' This must run before AddHistoryToContact, which reads TotalTimeSpan. It adds the
-        ' interval since StartTime to the total.
-        Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
+        ' This must run before AddHistoryToContact, which reads TotalTimeSpan. While the timer
+        ' runs, it adds the interval since StartTime to the total.
+        If Timer1.Enabled Then Me.TotalTimeSpan = Me.TotalTimeSpan.Add(DateTime.Now.Subtract(Me.StartTime))
         If AddHistoryToContact() = True Then
             ' The type index is saved only after the history is saved.
             Me.Preferences.SetValue("Types.SelectedIndex", CStr(Me.cboTypes.SelectedIndex))

@@ -364,6 +364,7 @@ Public Class frmRecordHistoryExtended
         Dim frm As New frmHistoryTimerSettings(HostApplication, HostFramework, Preferences)
 
         frm.ShowDialog(HostApplication)
+        frm.Dispose()
         SetTimerPreferences()
 
     End Sub
