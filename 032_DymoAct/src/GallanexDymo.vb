@@ -31,6 +31,7 @@ Public Class GallanexDymo
     Private Registration As Gallanex.Common.WebService.Registration
     Public ApplicationMode As GallanexEnumorators.ApplicationMode = GallanexEnumorators.ApplicationMode.WorkStation
     Private ProductIsSubscription As Boolean = False
+    Private UserExcluded As Boolean = False
 
 
 #Disable Warning BC60000
@@ -131,15 +132,19 @@ Public Class GallanexDymo
             ' logon.
             Gallanex.Common.Classes.ACTAPPFunctions.RemoveMenuItem(URN_DYMOREPORTABOUT, HostApplication)
 
-            ' ProcessName has no extension, hence GetFileNameWithoutExtension. Every process whose
-            ' name starts with "DYMO.ACT" is ended, not only one started here. Kill throwing for
-            ' any process ends the loop through the Catch.
+            ' ProcessName has no extension, hence GetFileNameWithoutExtension. Every process in this
+            ' session whose name starts with "DYMO.ACT" is ended, not only one started here. A Kill
+            ' that throws is logged and the loop goes on.
             If procDymo IsNot Nothing Then
                 Dim Processes() As Process = System.Diagnostics.Process.GetProcesses()
                 For Each Proc As Process In Processes
-                    If Proc.ProcessName.StartsWith(IO.Path.GetFileNameWithoutExtension(procDymoName)) Then
-                        Proc.Kill()
-                    End If
+                    Try
+                        If Proc.SessionId = System.Diagnostics.Process.GetCurrentProcess().SessionId AndAlso Proc.ProcessName.StartsWith(IO.Path.GetFileNameWithoutExtension(procDymoName)) Then
+                            Proc.Kill()
+                        End If
+                    Catch ex As Exception
+                        LogError.Write(ex, "BeforeLogoff:Kill")
+                    End Try
                 Next
             End If
 
@@ -172,6 +177,7 @@ Public Class GallanexDymo
         Try
             ' A fresh Process object is made at every logon.
             procDymo = New Process()
+            UserExcluded = False
 
             Dim SKU As String = CStr(Gallanex.Common.Utilities.GallanexEnumorators.GetProductSKU(PluginMode))
             Dim ProductName As String = CStr(Gallanex.Common.Utilities.GallanexEnumorators.GetProductName(PluginMode))
@@ -261,12 +267,14 @@ Public Class GallanexDymo
                             ' Addmenus runs for a user who is not listed and enabled. A list that
                             ' fails to load has the same effect.
                             If bolIsUser = False Then
+                                UserExcluded = True
                                 Exit Sub
                             End If
                         End If
                     Catch ex As Exception
                         LogError.Write(ex, "")
                         'User list is invalid in SKU.DataBase.Users  Terminating plugin.
+                        UserExcluded = True
                         Exit Sub
                     End Try
                 End If
@@ -405,6 +413,10 @@ Public Class GallanexDymo
     Private Sub HostApplication_CurrentViewChanged(ByVal Sender As Object, ByVal e As EventArgs)
         Try
 
+            If UserExcluded Then
+                Exit Sub
+            End If
+
             ' Each view change re-adds the button for the view just shown. The contact list uses
             ' its own URN, and all detail views share URN_DYMOREPORT.
             Select Case HostApplication.CurrentViewName
@@ -466,8 +478,9 @@ Public Class GallanexDymo
         Try
             ' The wait cursor is set before the form is built, which covers its construction time.
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-            Dim FRM As New frmDymo(HostApplication, HostFramework, Preferences)
-            FRM.ShowDialog()
+            Using FRM As New frmDymo(HostApplication, HostFramework, Preferences)
+                FRM.ShowDialog()
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "Error frmDymo")
             MessageBox.Show(ex.Message, "Error frmDymo", MessageBoxButtons.OK)
@@ -476,8 +489,9 @@ Public Class GallanexDymo
 
     Private Sub PrintContactsDymo()
         Try
-            Dim FRM As New frmDymo(HostApplication, HostFramework, Preferences)
-            FRM.ShowDialog()
+            Using FRM As New frmDymo(HostApplication, HostFramework, Preferences)
+                FRM.ShowDialog()
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "Error frmDymo:2")
             MessageBox.Show(ex.Message, "Error frmDymo", MessageBoxButtons.OK)
