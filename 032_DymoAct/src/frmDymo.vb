@@ -388,14 +388,14 @@ Public Class frmDymo
                     Exit For
                 Next
                 Dim objHostframeworkNote As Act.Framework.Notes.Note
-                ' The note and the activity go to the application's current contact, not cContact.
-                objHostframeworkNote = HostFramework.Notes.CreateNote(noteType, Preferences.GetValue("Dymo.PostAction.CreateNote.Note").ToString, Now(), False, HostApplication.ApplicationState.CurrentContact)
+                ' The note and the activity go to cContact, the contact just printed.
+                objHostframeworkNote = HostFramework.Notes.CreateNote(noteType, Preferences.GetValue("Dymo.PostAction.CreateNote.Note").ToString, Now(), False, cContact)
                 objHostframeworkNote.Update()
 
             End If
 
             If Preferences.GetValue("Dymo.PostAction.CreateActivity") = "TRUE" Then
-                HostApplication.UIActivityManager.ScheduleNewActivity(HostApplication.ActFramework.Activities.GetActivityType(Preferences.GetValue("Dymo.PostAction.CreateActivity.Type")), HostApplication.ApplicationState.CurrentContact)
+                HostApplication.UIActivityManager.ScheduleNewActivity(HostApplication.ActFramework.Activities.GetActivityType(Preferences.GetValue("Dymo.PostAction.CreateActivity.Type")), cContact)
             End If
 
         Catch ex As Exception
@@ -1025,6 +1025,7 @@ Public Class frmDymo
         Try
 
             If File.Exists(MapFileName) Then
+                dsMap = New DataSet
                 dsMap.ReadXml(MapFileName)
 
                 If dsMap.Tables(0).Columns("cr1") Is Nothing Then
@@ -1078,7 +1079,7 @@ Public Class frmDymo
                     ' maps to type 2, "MyTextObject3" to type 1 and anything unmatched to type 5.
                     ' ReplaceValue is not read for types 1 and 2.
                     If LabelObject.Name.ToUpper = "Top Address".ToUpper Then
-                        dr.Item("ReplaceType") = 1
+                        dr.Item("ReplaceType") = 2
                         dr.Item("ReplaceValue") = "{RETURN ADDRESS}"
                     ElseIf LabelObject.Name.ToUpper = "Return Address".ToUpper Then
                         dr.Item("ReplaceType") = 2
@@ -1090,7 +1091,7 @@ Public Class frmDymo
                         dr.Item("ReplaceType") = 1
                         dr.Item("ReplaceValue") = "{ADDRESS}"
                     ElseIf LabelObject.Name.ToUpper = "Bottom Address".ToUpper Then
-                        dr.Item("ReplaceType") = 2
+                        dr.Item("ReplaceType") = 1
                         dr.Item("ReplaceValue") = "{ADDRESS}"
                     ElseIf LabelObject.Name.ToUpper.Contains("TextObject".ToUpper) Then
                         dr.Item("ReplaceType") = 1
