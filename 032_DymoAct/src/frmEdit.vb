@@ -29,7 +29,7 @@ Public Class frmEdit
 			AddHandler cbocomponents.SelectedIndexChanged, AddressOf cbocomponents_SelectedIndexChanged
 			cbocomponents.SelectedIndex = 0
 		Catch ex As Exception
-
+			MessageBox.Show(ex.Message, "Dymo", System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
 	End Sub
 
