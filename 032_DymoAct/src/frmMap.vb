@@ -105,7 +105,7 @@ Public Class frmMap
 
             ' Setup object.
 
-            cboObjects.SelectedIndex = 0
+            If cboObjects.Items.Count > 0 Then cboObjects.SelectedIndex = 0
 
             ' Fill Field Combo
 
@@ -176,12 +176,14 @@ Public Class frmMap
             ' being left, so the radio choice is stored there before the next object's values
             ' load.
             SaveRow()
+            CurrentRow = Nothing
 
             ' These are cleared first so that an object mapped to an address or to no change
             ' doesn't show the previous object's field or text.
             cboFields.SelectedIndex = -1
             txtDynamic.Text = ""
 
+            If dsMap.Tables.Contains("Map") Then
             For Each row As DataRow In dsMap.Tables("Map").Rows
                 If row("ObjectName") = cboObjects.SelectedItem Then
 
@@ -206,6 +208,7 @@ Public Class frmMap
                     Exit For
                 End If
             Next
+            End If
 
         Catch ex As Exception
 
@@ -231,6 +234,7 @@ Public Class frmMap
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles bntFieldRad1.Click
         Dim mapFields As New DymoAct.frmFields(dsMap, dsFields, False)
         mapFields.ShowDialog()
+        mapFields.Dispose()
     End Sub
 
     Private Sub radAddress_CheckedChanged(sender As Object, e As EventArgs) Handles radAddress.CheckedChanged
@@ -244,5 +248,6 @@ Public Class frmMap
     Private Sub bntFieldRad2_Click(sender As Object, e As EventArgs) Handles bntFieldRad2.Click
         Dim mapFields As New DymoAct.frmFields(dsMap, dsFields, True)
         mapFields.ShowDialog()
+        mapFields.Dispose()
     End Sub
 End Class
