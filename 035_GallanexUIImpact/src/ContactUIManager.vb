@@ -110,7 +110,7 @@ Public Class ContactUIManager
 
                                 Case Act.Framework.Database.FieldDataType.Telephone
 
-                                    If (Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) Is Nothing) Then
+                                    If (Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) Is Nothing) Then
 
                                         If lPhones = True Then
                                             '
@@ -170,7 +170,7 @@ Public Class ContactUIManager
 
                                 Case Act.Framework.Database.FieldDataType.Email
 
-                                    If (Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) Is Nothing) Then
+                                    If (Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) Is Nothing) Then
 
                                         If lEmail = True Then
                                             '
@@ -248,10 +248,10 @@ Public Class ContactUIManager
 
                 End If
 
-                ' The length check keeps Substring(0, 21) from throwing on names shorter than 21
+                ' The length check keeps Substring(0, 18) from throwing on names shorter than 18
                 ' characters.
-                If ctrl.Name.Length > 20 Then
-                    If ctrl.Name.Substring(0, 21) = "UiBtnGallanexCalculator" Then
+                If ctrl.Name.Length > 17 Then
+                    If ctrl.Name.Substring(0, 18) = "UiBtnGallanexPhone" Or ctrl.Name.Substring(0, 18) = "UiBtnGallanexEmail" Then
                         aButtons.Add(ctrl)
                     End If
                 End If
@@ -282,7 +282,15 @@ Public Class ContactUIManager
             For Each ctrl In ctrlPickList.Controls
 
                 If TypeOf ctrl Is System.Windows.Forms.TextBox Then
-
+                    ' The field's button is removed by the caller, so the field and its four
+                    ' ancestors get back the 24 pixels NuPicklistControlAddHandler took from them.
+                    If Not Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) Is Nothing Or Not Gallanex.Common.Classes.ACTAPPFunctions.FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) Is Nothing Then
+                        ctrl.Width += 24
+                        ctrl.Parent.Width += 24
+                        ctrl.Parent.Parent.Width += 24
+                        ctrl.Parent.Parent.Parent.Width += 24
+                        ctrl.Parent.Parent.Parent.Parent.Width += 24
+                    End If
                 End If
 
                 If ctrlPickList.HasChildren Then
@@ -347,6 +355,7 @@ Public Class ContactUIManager
                 With d_gfx
                     .DrawImage(bImage, 0, 0, d_bmp.Width + 1, d_bmp.Height + 1)
                 End With
+                d_gfx.Dispose()
 
                 CType(sender, Act.UI.Core.CommandBarLabel).Image = d_bmp
 
@@ -472,6 +481,8 @@ Public Class ContactUIManager
                     Dim lActivity As Boolean = False
                     Dim lTempClean As Boolean = True
 
+                    Try
+
                     ' The file name is taken between the last backslash and the last dot. For
                     ' example, "C:\T\HTML - Email Template.htm" gives "HTML - Email Template". A
                     ' path with no dot throws here, and the handler logs it.
@@ -488,10 +499,12 @@ Public Class ContactUIManager
 
                     Gallanex.Common.DocEngine.Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, wbMain, oMergeDocuments.EmailSubjectLine(CType(oPreferences, Gallanex.Common.DocEngine.PreferencesDataSet)), True, False, False, Nothing, True)
 
-                    ' The progress bar is closed and the merger disposed only after the send
-                    ' returns.
-                    oMergeDocuments.ProgressBarClose()
-                    oMergeDocuments.Dispose()
+                    Finally
+                        ' The progress bar is closed and the merger disposed once the send
+                        ' returns or fails.
+                        oMergeDocuments.ProgressBarClose()
+                        oMergeDocuments.Dispose()
+                    End Try
 
             End Select
 

@@ -125,7 +125,7 @@ Public Class ContactUIManager
                                 Dim nuHeight As Integer = ParentNuPickList.Height
                                 Select Case fld.ACTFieldType
                                     Case FieldDataType.Phone
-                                        If FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) Is Nothing Then
+                                        If FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) Is Nothing Then
                                             If lPhone = True Then
                                                 Dim UiBtnPhone As New System.Windows.Forms.Button
                                                 UiBtnPhone.BackColor = System.Drawing.SystemColors.Control
@@ -169,7 +169,7 @@ Public Class ContactUIManager
                                             End If
                                         End If
                                     Case FieldDataType.Email
-                                        If FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) Is Nothing Then
+                                        If FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) Is Nothing Then
                                             If lEmail = True Then
                                                 Dim UiBtnEMail As New System.Windows.Forms.Button
                                                 UiBtnEMail.BackColor = System.Drawing.SystemColors.Control
@@ -222,12 +222,9 @@ Public Class ContactUIManager
                 If Ctrl.ToString = "Act.UI.PickList.NuPicklistControl" Then
                     RemoveHandlerForPickList(Ctrl, CType(Ctrl, NuPicklistControl).FieldName, Ctrl)
                 End If
-                ' The length guard keeps Substring(21) in range. A name of exactly 21 characters
-                ' yields an empty string.
-                If Ctrl.Name.Length > 20 Then
-                    If Ctrl.Name.Substring(21) = "UiBtnGallanexCalculator" Then
-                        objControlsForRemoval.Add(Ctrl)
-                    End If
+                ' The phone and e-mail buttons NuPicklistControlAddHandler added are removed.
+                If Ctrl.Name.StartsWith("UiBtnGallanexPhone") OrElse Ctrl.Name.StartsWith("UiBtnGallanexEmail") Then
+                    objControlsForRemoval.Add(Ctrl)
                 End If
                 If Ctrl.HasChildren Then
                     RemoveHandlerForDetailsView(Ctrl)
@@ -244,6 +241,15 @@ Public Class ContactUIManager
         Try
             For Each ctrl As Control In ctrlPickList.Controls
                 If TypeOf ctrl Is System.Windows.Forms.TextBox Then
+                    ' The field's button is removed by the caller, so the field and its four
+                    ' ancestors get back the 24 px NuPicklistControlAddHandler took from them.
+                    If FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) IsNot Nothing OrElse FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) IsNot Nothing Then
+                        ctrl.Width += 24
+                        ctrl.Parent.Width += 24
+                        ctrl.Parent.Parent.Width += 24
+                        ctrl.Parent.Parent.Parent.Width += 24
+                        ctrl.Parent.Parent.Parent.Parent.Width += 24
+                    End If
                 End If
                 If ctrlPickList.HasChildren Then
                     RemoveHandlerForPickList(ctrl, FieldName, ParentNuPickList)
@@ -293,6 +299,7 @@ Public Class ContactUIManager
                 ' The image is drawn at 25×25 onto a 24×24 canvas, so its last row and column are
                 ' cropped.
                 oGraphics.DrawImage(bImage, 0, 0, oBmp.Width + 1, oBmp.Height + 1)
+                oGraphics.Dispose()
                 CType(sender, CommandBarLabel).Image = oBmp
             End If
         End If
@@ -418,6 +425,7 @@ Public Class ContactUIManager
                     Dim fscls_Filepath As String = CType(oSender, Menu).Tag.ToString
 
                     Dim mdoc As New MergeDocuments(HostApplication, HostFramework, HostApplication.ApplicationState.CurrentContact)
+                    Try
                     Dim prefs As New PreferencesDataSet(GallanexEnumorators.GetPreferencePath() & "\" & GallanexEnumorators.GallanexSupportFolder & "\Gallanex.Common.DocEngine\")
                     Dim preview As String = String.Empty
                     Dim returnhtml As Boolean = False
@@ -435,8 +443,12 @@ Public Class ContactUIManager
 
                     Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, messagebody, mdoc.EmailSubjectLine(prefs), True, False, False, Nothing, True)
 
-                    mdoc.ProgressBarClose()
-                    mdoc.Dispose(True)
+                    Finally
+                        ' The progress bar is closed and the merger disposed whether the send
+                        ' returns or fails.
+                        mdoc.ProgressBarClose()
+                        mdoc.Dispose(True)
+                    End Try
 
             End Select
         Catch ex As Exception
