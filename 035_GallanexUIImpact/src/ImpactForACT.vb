@@ -325,12 +325,14 @@ Partial Public Class ImpactforACT
                     images = srcFiles.GetFiles("*.jpg")
                     For Each image In images
 
-                        Using Stream = New IO.FileStream(image.FullName, IO.FileMode.Open)
-                            lstTabImageList.Images.Add(image.Name.Replace(".jpg", "") & "_GallanexCustomTab", Drawing.Image.FromStream(Stream))
+                        Using Stream = New IO.FileStream(image.FullName, IO.FileMode.Open), StreamImage = Drawing.Image.FromStream(Stream)
+                            lstTabImageList.Images.Add(image.Name.Replace(".jpg", "") & "_GallanexCustomTab", New Drawing.Bitmap(StreamImage))
                         End Using
                     Next
 
+                    Dim oldTabImageList As ImageList = tbcTabControl.ImageList
                     tbcTabControl.ImageList = lstTabImageList
+                    If oldTabImageList IsNot Nothing AndAlso oldTabImageList IsNot lstTabImageList AndAlso "ImpactImageList".Equals(oldTabImageList.Tag) Then oldTabImageList.Dispose()
                     For Each tab As TabPage In tbcTabControl.TabPages
                         ' Built-in tabs match by name against the keys above, such as
                         ' "historyTab". A tab whose name has no key gets no image.
