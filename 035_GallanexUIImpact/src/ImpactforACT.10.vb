@@ -173,7 +173,9 @@ Partial Public Class ImpactforACT
                         If IO.File.Exists(strImageFilePath) Then
                             'Workaround for GDI+ created as exeptions '.FromFile Build a GDI+ Exception
                             Using fs As New IO.FileStream(strImageFilePath, IO.FileMode.Open)
-                                bmp = CType(Bitmap.FromStream(fs), Bitmap)
+                                Using img As Image = Image.FromStream(fs)
+                                    bmp = New Bitmap(img)
+                                End Using
                             End Using
                         End If
 
@@ -615,6 +617,7 @@ Partial Public Class ImpactforACT
                 'Create new form - This needs to be done at this point as we need to access a function and Sub within the form.
                 Dim TabEventArgs As New Classes.CustomViewEventArgs(Nothing, EntityName)
                 TabEventArgs.Cancel = Gallanex.Common.Toolkit.Tabs.RaiseEventBeforeNew(TabEventArgs)
+                If TabEventArgs.Cancel Then Exit Sub
 
                 Dim TabPage As System.Windows.Forms.TabPage
 
