@@ -171,9 +171,9 @@ Partial Public Class ImpactforACT
                                 ' both branches.
                                 If ApplicationMode = GallanexEnumorators.ApplicationMode.AppointmentManager Then
                                 Else
-                                    ' The comparison is case-sensitive. Only exactly "FALSE"
+                                    ' The comparison is case-sensitive. Only exactly "TRUE"
                                     ' removes the group, and any other value adds it.
-                                    If Preferences.GetValue("HideWizardTab") = "FALSE" Then
+                                    If Preferences.GetValue("HideWizardTab") = "TRUE" Then
                                         If Not UltraExplorerBar Is Nothing AndAlso UltraExplorerBar.Groups.Exists(GALLANEX_URN_VIEW_NEW) Then
                                             UltraExplorerBar.Groups.RemoveAt(UltraExplorerBar.Groups.IndexOf(GALLANEX_URN_VIEW_NEW))
                                         End If
@@ -256,8 +256,8 @@ Partial Public Class ImpactforACT
                         ' the default icon stays.
                         Dim sFile As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & DisplayName & ".jpg"
                         If System.IO.File.Exists(sFile) Then
-                            Using fsImg As System.IO.FileStream = New System.IO.FileStream(sFile, IO.FileMode.Open)
-                                bmp = System.Drawing.Bitmap.FromStream(fsImg)
+                            Using fsImg As System.IO.FileStream = New System.IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
+                                bmp = New System.Drawing.Bitmap(System.Drawing.Bitmap.FromStream(fsImg))
                             End Using
                         End If
                     Catch ex As Exception
@@ -277,8 +277,8 @@ Partial Public Class ImpactforACT
                     Dim sFile As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & DisplayName & ".jpg"
                     If System.IO.File.Exists(sFile) Then
                         Dim bmpImage As Bitmap = Nothing
-                        Using fsImg As System.IO.FileStream = New System.IO.FileStream(sFile, IO.FileMode.Open)
-                            bmpImage = System.Drawing.Bitmap.FromStream(fsImg)
+                        Using fsImg As System.IO.FileStream = New System.IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
+                            bmpImage = New System.Drawing.Bitmap(System.Drawing.Bitmap.FromStream(fsImg))
                         End Using
                         UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.ActiveAppearance.Image = bmpImage
                         UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.HeaderAppearance.Image = bmpImage
@@ -302,7 +302,7 @@ Partial Public Class ImpactforACT
         Try
             For Each oRow As AvailViewsRow In AvailViewsDataTable.Rows
                 If oRow.ViewIsCustomTable Then
-                    Dim ViewName As String = GALLANEX_URN_VIEW & oRow.ViewName
+                    Dim ViewName As String = GALLANEX_URN_VIEW & oRow.ViewKey
                     ACTAPPFunctions.RemoveMenuItem(ViewName, HostApplication)
 
 
