@@ -114,6 +114,7 @@ Partial Public Class ImpactforACT
                         If ByteScale > 5 Then Graphic16.DrawLine(Pens.Lime, 1, 10, 14, 10)
                         If ByteScale > 3 Then Graphic16.DrawLine(Pens.Lime, 1, 12, 14, 12)
                         Graphic16.DrawLine(Pens.Lime, 1, 14, 14, 14)
+                        Graphic16.Dispose()
 
                         Dim Graphic As Graphics = Graphics.FromImage(x24)
                         ' The 32-pixel image repeats the 16-pixel pattern with 2-pixel-thick bars
@@ -148,18 +149,19 @@ Partial Public Class ImpactforACT
                         End If
                         Graphic.DrawLine(Pens.Lime, 1, 28, 30, 28)
                         Graphic.DrawLine(Pens.Lime, 1, 29, 30, 29)
-
-                        ' The cached text is updated before the button is built; if the
-                        ' constructor fails, Exit Sub skips the toolbar swap and the timer setup
-                        ' below, and the same text will not trigger another attempt.
-                        CurrentMemoryUsageString = sMemoryEstimated
+                        Graphic.Dispose()
 
                         Dim cbb As CommandBarButton
                         Try
                             cbb = New CommandBarButton(sMemoryEstimated, sMemoryEstimated, Nothing, urn, x24, x16)
                         Catch ex As Exception
-                            Exit Sub
+                            Throw
                         End Try
+
+                        ' The cached text is updated only once the button is built; if the
+                        ' constructor fails, the Catch below logs it, the timer setup still runs,
+                        ' and the same text triggers another attempt.
+                        CurrentMemoryUsageString = sMemoryEstimated
 
                         ' An unrecognised style leaves the button's default display style.
                         Select Case PreferencesMemory.GetValue("ToolBarDisplayStyle")
