@@ -120,7 +120,7 @@ Partial Public Class ImpactforACT
 
             If Thread.CurrentThread.ThreadState = ThreadState.Running Then
 
-                Dim oInstance As New Gallanex.Common.Utilities.frmProgressBar
+                Using oInstance As New Gallanex.Common.Utilities.frmProgressBar
 
                 If Thread.CurrentThread.ThreadState = ThreadState.Running Then
                     oInstance.ProgressBar1.Style = ProgressBarStyle.Marquee
@@ -143,6 +143,7 @@ Partial Public Class ImpactforACT
                     ' ShowDialog blocks this thread until the form is closed.
                     oInstance.ShowDialog()
                 End If
+                End Using
 
 
             End If

@@ -348,7 +348,7 @@ Partial Public Class ImpactforACT
       ' Thread state is checked before each step so no dialog is raised on a thread being
       ' aborted.
       If Thread.CurrentThread.ThreadState = ThreadState.Running Then
-        Dim oProgressBar As New Utilities.frmProgressBar
+        Using oProgressBar As New Utilities.frmProgressBar
         If Thread.CurrentThread.ThreadState = ThreadState.Running Then oProgressBar.ProgressBar1.Style = ProgressBarStyle.Marquee
         If Thread.CurrentThread.ThreadState = ThreadState.Running Then oProgressBar.Text = "Initializing module."
         If Thread.CurrentThread.ThreadState = ThreadState.Running Then oProgressBar.ProgressBar1.MarqueeAnimationSpeed = 20
@@ -357,6 +357,7 @@ Partial Public Class ImpactforACT
         End If
         ' ShowDialog blocks this thread until the form closes.
         If Thread.CurrentThread.ThreadState = ThreadState.Running Then oProgressBar.ShowDialog()
+        End Using
       End If
     Catch ex As ThreadAbortException
     Catch ex As Exception
