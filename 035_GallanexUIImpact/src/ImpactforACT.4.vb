@@ -249,7 +249,7 @@ Partial Public Class ImpactforACT
 
 
     Private Sub AddhandlersContacts()
-        RemovehandlersTasks()
+        RemovehandlersContacts()
         tbACTContactListMoveFirst = Gallanex.Common.Classes.ACTAPPFunctions.GetToolBarinACT("CONTACT LIST TOOLBAR", "act-ui://com.act/custom/contactnav/start", HostApplication)
         If tbACTContactListMoveFirst Is Nothing = False Then AddHandler tbACTContactListMoveFirst.Click, AddressOf tbACTContactListMoveFirst_Click
         tbACTContactListMovePrevious = Gallanex.Common.Classes.ACTAPPFunctions.GetToolBarinACT("CONTACT LIST TOOLBAR", "act-ui://com.act/custom/contactnav/backward", HostApplication)
@@ -469,13 +469,13 @@ Partial Public Class ImpactforACT
     ''' The host's Next button moves the custom calendar forward by its own current period.
     ''' </summary>
     Sub tbACTCalendarMoveFoward_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MoveNext()
+        If UsrViewCalendar Is Nothing = False Then UsrViewCalendar.MoveNext()
     End Sub
     Sub tbACTCalendarMovePrevious_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MovePrevious()
+        If UsrViewCalendar Is Nothing = False Then UsrViewCalendar.MovePrevious()
     End Sub
     Sub tbACTCalendarToday_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.GoToToday()
+        If UsrViewCalendar Is Nothing = False Then UsrViewCalendar.GoToToday()
     End Sub
     ''' <summary>
     ''' The custom calendar view is created on demand, so printing works before it has been shown.
