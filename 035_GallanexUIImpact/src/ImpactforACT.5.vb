@@ -446,6 +446,7 @@ Partial Public Class ImpactforACT
             Dim fAbout As New frmAboutImpact(HostApplication, HostFramework, AvailViewsDataTable, AssemblyInfo, ProductMode, ApplicationMode, PluginMode, String.Empty, SelectedTabIndex, _
                                              Preferences, PreferencesContactList, PreferencesGroupList, PreferencesCompanyList, PreferencesCalendar, PreferencesTaskList, PreferencesOpportunityList, PreferencesReportRuntime, PreferencesMemory)
             fAbout.ShowDialog(HostApplication)
+            fAbout.Dispose()
             RemoveHandler frmAboutImpact.PreferencesSaved, AddressOf Me.PreferencesSaved
         Catch ex As Exception
             LogError.Write(ex, "DisplayAbout")
@@ -480,6 +481,7 @@ Partial Public Class ImpactforACT
 
             Dim frm As New frmImporter(HostFramework, Preferences)
             frm.ShowDialog(HostApplication)
+            frm.Dispose()
             ' Refreshed after the modal import closes so that the views show the imported
             ' records.
             Me.RefreshAllViewCustom()
@@ -656,10 +658,14 @@ Partial Public Class ImpactforACT
                         Dim APPPath As String = System.Windows.Forms.Application.StartupPath & "\Plugins\Gallanex.Custom.BigEasyLogo.jpg"
                         If IO.File.Exists(APPPath) Then
                             ' This assumes the panel's first child is a PictureBox; a failed
-                            ' cast is caught and logged. A Bitmap built from a path keeps that
-                            ' file open for as long as the image is alive, and a new one is
-                            ' loaded on every refresh.
-                            CType(FindControl("brandingTablePanel", HostApplication).Controls.Item(0), PictureBox).Image = New Bitmap(APPPath)
+                            ' cast is caught and logged. The image is copied from the file so
+                            ' the file is not held open, and the previous image is released.
+                            Dim LogoBox As PictureBox = CType(FindControl("brandingTablePanel", HostApplication).Controls.Item(0), PictureBox)
+                            Dim OldLogo As Image = LogoBox.Image
+                            Using FileLogo As New Bitmap(APPPath)
+                                LogoBox.Image = New Bitmap(FileLogo)
+                            End Using
+                            If Not OldLogo Is Nothing Then OldLogo.Dispose()
                         End If
                     End If
                 End If

@@ -476,6 +476,7 @@ Partial Public Class ImpactforACT
                                            PreferencesCompanyList, PreferencesCalendar, PreferencesTaskList, PreferencesOpportunityList, PreferencesReportRuntime, PreferencesMemory)
 
                     frmObj.ShowDialog(HostApplication)
+                    frmObj.Dispose()
                     RemoveHandler frmAboutImpact.PreferencesSaved, AddressOf PreferencesSaved
 
                 Case GallanexEnumorators.PluginMode.ViewCustomDataForm
@@ -523,6 +524,7 @@ Partial Public Class ImpactforACT
         Try
             Dim frm As New frmImporter(HostFramework, Preferences)
             frm.ShowDialog(HostApplication)
+            frm.Dispose()
             ' All custom views are refreshed once the importer closes, whether or not anything
             ' was imported.
             RefreshAllViewCustom()
