@@ -73,7 +73,7 @@ Partial Public Class ImpactforACT
                     ' FileMode.Open throws if the file is gone by now. The outer Catch logs
                     ' this and the handler continues, and Using closes the stream even when
                     ' the lookup fails.
-                    Using fs As New FileStream(viewPath, FileMode.Open)
+                    Using fs As New FileStream(viewPath, FileMode.Open, FileAccess.Read)
                         contacts = Nothing
                         ' The criteria are read from the open stream, so the lookup must run
                         ' inside the Using block.
@@ -129,6 +129,7 @@ Partial Public Class ImpactforACT
                     Math_AttachEvents()
                     'SWAP End
                     HostApplication_CurrentViewChangedToContactDetails()
+                    ImpactDetailsViewUpdate(HostApplication.CurrentViewName)
 
                 Case "Act.UI.ICompanyListView"
                     HostApplication_CurrentViewChangedToCompanyList()
@@ -138,6 +139,7 @@ Partial Public Class ImpactforACT
                     Math_AttachEvents()
                     'SWAP End
                     HostApplication_CurrentViewChangedToCompanyDetails()
+                    ImpactDetailsViewUpdate(HostApplication.CurrentViewName)
 
                 Case "Act.UI.IGroupListView"
                     HostApplication_CurrentViewChangedToGroupList()
@@ -147,6 +149,7 @@ Partial Public Class ImpactforACT
                     Math_AttachEvents()
                     'SWAP End
                     HostApplication_CurrentViewChangedToGroupDetails()
+                    ImpactDetailsViewUpdate(HostApplication.CurrentViewName)
 
                 Case "Act.UI.IOpportunityView"
                     HostApplication_CurrentViewChangedToOpportunityList()
@@ -156,6 +159,7 @@ Partial Public Class ImpactforACT
                     Math_AttachEvents()
                     'SWAP End
                     HostApplication_CurrentViewChangedToOpportunityDetail()
+                    ImpactDetailsViewUpdate(HostApplication.CurrentViewName)
 
                 Case "Act.UI.ICalendarView"
                     HostApplication_CurrentViewChangedToCalendar()

@@ -117,7 +117,7 @@ Partial Public Class ImpactforACT
                     If File.Exists(qryPath) Then
                         ' The stream stays open inside Using until LoadLookupCriteria has read
                         ' it. It is closed even if the lookup throws.
-                        Using qryStream As FileStream = New FileStream(qryPath, System.IO.FileMode.Open)
+                        Using qryStream As FileStream = New FileStream(qryPath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                             ' load the lookup
                             Dim lookupContacts As ContactList = Nothing
                             ' The loaded criteria replace the current lookup. The matching

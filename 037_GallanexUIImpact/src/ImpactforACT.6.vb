@@ -70,7 +70,7 @@ Partial Public Class ImpactforACT
 
 						' Using closes the query file even when the lookup throws; the error is
 						' then logged under "MemoryManagment".
-						Using fstream As New FileStream(TestFile, FileMode.Open)
+						Using fstream As New FileStream(TestFile, FileMode.Open, FileAccess.Read)
 							Dim objContacts As ContactList
 							objContacts = Nothing
 
