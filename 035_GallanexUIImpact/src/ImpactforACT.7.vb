@@ -274,13 +274,15 @@ Partial Public Class ImpactforACT
                         RemoveToolBarItem(URN_OPPORTUNITYSPLIT, HostApplication)
                     Case True
                         AddToolBarItem("Opportunity List Toolbar", URN_OPPORTUNITYSPLIT, "Split", "Split screen mode", ACTSplitIconImage, ACTSplitIconImage, HostApplication, False, 2, 2)
-                        ' Only the detail menu command is taken over from this view. The list menu
-                        ' command is re-pointed only when the detail view takes this branch first.
+                        ' The detail and list menu commands are both re-pointed here, whichever
+                        ' view takes this branch first.
                         If Not HostApplication.IsCommandRegistered(URN_OPPORTUNITYSPLIT) Then
                             ' This entire sub-class may be, or may have already been, called... if the plugin has already been loaded
                             HostApplication.RegisterCommand(URN_OPPORTUNITYSPLIT, AddressOf OpportunitySplitScreen_Click, RegisterType.Exclusive)
                             HostApplication.RevokeCommand("act-ui://com.act/application/menu/view/opportunitydetail")
                             HostApplication.RegisterCommand("act-ui://com.act/application/menu/view/opportunitydetail", AddressOf OpportunityDetailsScreen_Click, RegisterType.Exclusive)
+                            HostApplication.RevokeCommand("act-ui://com.act/application/menu/view/opportunitylist") 'clean up a previous registration from a previous load
+                            HostApplication.RegisterCommand("act-ui://com.act/application/menu/view/opportunitylist", AddressOf OpportunityListScreen_Click, RegisterType.Exclusive)
                         End If
                 End Select
 
