@@ -35,5 +35,6 @@ Public Class Lookup
             Dim ctcLookup As ContactLookup = HostFramework.Lookups.LookupContactsReplace(criCriteria, True, True)
             HostApplication.UILookupManager.LookupContacts(ctcLookup, False)
         End If
+        Return True
     End Function ''ContactLookup
 End Class ''Lookup
