@@ -802,7 +802,7 @@ Partial Public Class frmDialogPrintv12
                 If sOldFile.ToUpper.EndsWith(".TPL") Then
                     oSaveFileDialog.Filter = "ACT Template (*.TPL)|*.TPL"
                 Else
-                    oSaveFileDialog.Filter = "Word Template (*.ADT)|*.ADT"
+                    oSaveFileDialog.Filter = "Template (*" & System.IO.Path.GetExtension(sOldFile) & ")|*" & System.IO.Path.GetExtension(sOldFile)
                 End If
 
                 oSaveFileDialog.InitialDirectory = sPath

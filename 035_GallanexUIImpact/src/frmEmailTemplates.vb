@@ -32,6 +32,7 @@ Public Class frmEmailTemplates
     End Structure
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
     Declare Function ExtractIcon Lib "shell32.dll" Alias "ExtractIconA" (ByVal hInst As Integer, ByVal lpszExeFileName As String, ByVal nIconIndex As Integer) As Integer
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Public Shared sFolderPath As String = String.Empty
     Private nIndex As Integer = 0
     Private PreferencesPrint As PreferencesDataSet
@@ -91,7 +92,9 @@ Public Class frmEmailTemplates
                     ' fi.hIcon, which matches ImageList1's size.
                     imghandle = SHGetFileInfo(myfile, 0, fi, Marshal.SizeOf(fi), SHGFI_ICON Or SHGFI_SMALLICON)
                     Try
-                        myIcon = System.Drawing.Icon.FromHandle(fi.hIcon)
+                        myIcon = CType(System.Drawing.Icon.FromHandle(fi.hIcon).Clone(), Icon)
+                        DestroyIcon(fi.hIcon)
+                        fi.hIcon = IntPtr.Zero
                     Catch ex As System.Exception
                         Gallanex.Common.Utilities.LogError.Write(ex, "myIcon")
                     End Try
@@ -125,9 +128,9 @@ Public Class frmEmailTemplates
                     aItems(0) = CStr(row("EmailTemplateTitle"))
                     aItems(1) = CStr(row("EmailTemplateLocation"))
                     aItems(2) = CStr(row("EmailTemplateType"))
-                    Dim li As New ListViewItem(aItems, nIndex)
+                    Dim li As New ListViewItem(aItems, CInt(IIf(myIcon Is Nothing, -1, nIndex)))
                     Me.ListView1.Items.Add(li)
-                    nIndex = nIndex + 1
+                    If Not myIcon Is Nothing Then nIndex = nIndex + 1
                 End If
             Next
         Catch ex As Exception
@@ -269,7 +272,7 @@ Public Class frmEmailTemplates
                 If sFilePath.ToUpper.EndsWith(".TPL") Then
                     saveFileDialog1.Filter = "ACT Template (*.TPL)|*.TPL"
                 Else
-                    saveFileDialog1.Filter = "Word Template (*.ADT)|*.ADT"
+                    saveFileDialog1.Filter = "Template (*" & System.IO.Path.GetExtension(sFilePath) & ")|*" & System.IO.Path.GetExtension(sFilePath)
                 End If
                 saveFileDialog1.InitialDirectory = sFileFolder
                 saveFileDialog1.FilterIndex = 1

@@ -282,11 +282,11 @@ Partial Public Class frmEmailTemplates
                 Dim sPath As String = sFN.Substring(0, sFN.LastIndexOf("\") + 1)
 
                 Dim saveFileDialog As New SaveFileDialog()
-                ' A TPL source is saved as TPL; any other type is offered as ADT.
+                ' A TPL source is saved as TPL; any other type keeps its own extension.
                 If sFN.ToUpper.EndsWith(".TPL") Then
                     saveFileDialog.Filter = "ACT Template (*.TPL)|*.TPL"
                 Else
-                    saveFileDialog.Filter = "Word Template (*.ADT)|*.ADT"
+                    saveFileDialog.Filter = "Template (*" & System.IO.Path.GetExtension(sFN) & ")|*" & System.IO.Path.GetExtension(sFN)
                 End If
                 saveFileDialog.InitialDirectory = sPath
                 saveFileDialog.FilterIndex = 1

@@ -279,11 +279,11 @@ Public Class frmEmailTemplates
                 Dim sPath As String = sSourceFile.Substring(0, sSourceFile.LastIndexOf("\") + 1)
                 Dim SaveFileDialog1 As SaveFileDialog = New SaveFileDialog()
 
-                ' A TPL is duplicated as TPL. Any other type is offered as ADT.
+                ' A TPL is duplicated as TPL. Any other type keeps its own extension.
                 If sSourceFile.ToUpper.EndsWith(".TPL") Then
                     SaveFileDialog1.Filter = "ACT Template (*.TPL)|*.TPL"
                 Else
-                    SaveFileDialog1.Filter = "Word Template (*.ADT)|*.ADT"
+                    SaveFileDialog1.Filter = "Template (*" & System.IO.Path.GetExtension(sSourceFile) & ")|*" & System.IO.Path.GetExtension(sSourceFile)
                 End If
 
                 SaveFileDialog1.InitialDirectory = sPath
