@@ -168,7 +168,7 @@ Public Class frmNavButtonsArrange
 #Region " Move Buttons (to horizontal) "
     Private Sub lbAvail_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbAvail.SelectedIndexChanged
         Try
-            Me.uiBtnAdd.Enabled = (Me.lbAvail.SelectedIndex > -1)
+            Me.uiBtnAdd.Enabled = (Me.lbAvail.SelectedIndex > -1) AndAlso Me.lbVisible.Items.Count < 15
         Catch ex As Exception
             LogError.Write(ex, "lbAvail_SelectedIndexChanged")
         End Try
@@ -191,7 +191,7 @@ Public Class frmNavButtonsArrange
 
     Private Sub uiBtnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnAdd.Click
         Try
-            If Me.lbAvail.SelectedIndex <> -1 Then
+            If Me.lbAvail.SelectedIndex <> -1 AndAlso Me.lbVisible.Items.Count < 15 Then
                 Dim currentIndex As Integer = Me.lbAvail.SelectedIndex
                 Dim SelectedControl As Objects.ObjectNamed = CType(Me.lbAvail.Items.Item(Me.lbAvail.SelectedIndex), Objects.ObjectNamed)
                 Me.lbAvail.Items.RemoveAt(Me.lbAvail.SelectedIndex)
@@ -209,7 +209,7 @@ Public Class frmNavButtonsArrange
             End If
             ' Adding from an empty list is blocked here, because selecting -1 may not raise the
             ' change event that would otherwise disable the button.
-            Me.uiBtnAdd.Enabled = Not (Me.lbAvail.Items.Count = 0)
+            Me.uiBtnAdd.Enabled = Not (Me.lbAvail.Items.Count = 0) AndAlso Me.lbVisible.Items.Count < 15
         Catch ex As Exception
             LogError.Write(ex, "uiBtnAdd_Click")
         End Try
@@ -407,7 +407,9 @@ Public Class frmNavButtonsArrange
                 Dim Filepath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & CType(lbVisible.SelectedItem, Utilities.Objects.ObjectNamed).Value.ToString & ".jpg"
                 If IO.File.Exists(Filepath) = True Then
                     Using fs As New FileStream(Filepath, FileMode.Open)
-                        btnImage.Image = Image.FromStream(fs)
+                        Using img As Image = Image.FromStream(fs)
+                            btnImage.Image = New System.Drawing.Bitmap(img)
+                        End Using
                     End Using
                 End If
             Catch ex As Exception
