@@ -371,10 +371,12 @@ Public Class frmRecordHistoryExtended
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
         Dim moreTimeSpan2 As System.TimeSpan
-        ' This adds the segment since the last StartTime, so the running interval is counted in
-        ' the history duration.
-        moreTimeSpan2 = Date.Now.Subtract(StartTime)
-        TotalTimeSpan = TotalTimeSpan.Add(moreTimeSpan2)
+        ' While the timer runs, this adds the segment since the last StartTime, so the running
+        ' interval is counted in the history duration.
+        If Timer1.Enabled = True Then
+            moreTimeSpan2 = Date.Now.Subtract(StartTime)
+            TotalTimeSpan = TotalTimeSpan.Add(moreTimeSpan2)
+        End If
         If AddHistoryToContact() Then
             ' The type index is saved only after a successful save; load reuses it when no
             ' HistoryType is passed.
