@@ -181,9 +181,10 @@ Public Class frmViewGeneric
 
 
         Catch ex As Exception
-            ' The error is logged and swallowed. The constructor still completes and leaves a
+            ' The error is logged and passed on, so the constructor fails rather than leaving a
             ' form with no view.
             LogError.Write(ex, "usrEntityGridExControl.AddEntityGridExControl")
+            Throw
         End Try
     End Sub
 

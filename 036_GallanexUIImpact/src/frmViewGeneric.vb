@@ -173,6 +173,7 @@ Public Class frmViewGeneric
             End Select
         Catch ex As Exception
             LogError.Write(ex, "usrEntityGridExControl.AddEntityGridExControl")
+            Throw
         End Try
 
     End Sub

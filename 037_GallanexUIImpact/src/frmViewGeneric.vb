@@ -181,9 +181,10 @@ Public Class frmViewGeneric
                     End If
             End Select
         Catch ex As Exception
-            ' Errors are logged and swallowed, so the form still opens, but usrViewGeneric may be
-            ' Nothing.
+            ' Errors are logged and passed on, so the constructor fails rather than leaving a
+            ' form with no view.
             LogError.Write(ex, "usrEntityGridExControl.AddEntityGridExControl")
+            Throw
         End Try
     End Sub
 
