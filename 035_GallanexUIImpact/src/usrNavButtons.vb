@@ -244,8 +244,10 @@ Public Class usrNavButtons
                     ' Failures reading the workgroup file are discarded, leaving the embedded
                     ' fallback image.
                     If System.IO.File.Exists(imgfile) Then
-                        Using stream As New IO.FileStream(imgfile, IO.FileMode.Open)
-                            btn.Image = System.Drawing.Bitmap.FromStream(stream)
+                        Using stream As New IO.FileStream(imgfile, IO.FileMode.Open, IO.FileAccess.Read)
+                            Using img As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                                btn.Image = New System.Drawing.Bitmap(img)
+                            End Using
                         End Using
 
                     End If
@@ -376,8 +378,8 @@ Public Class usrNavButtons
 
     ''' <summary>
     ''' Relabels a custom slot from stored preferences on every resize. A configured slot takes the
-    ''' stored display name, not the entity descriptor DisplayName that LoadPreferenceForButton
-    ''' shows. A "(none)" key also takes the stored display name.
+    ''' entity descriptor DisplayName when one is found, as LoadPreferenceForButton shows, and
+    ''' otherwise the stored display name. A "(none)" key takes the default "CustomN" label.
     ''' </summary>
     Private Sub SetButtonTextCustom(ByVal btn As DevExpress.XtraEditors.DropDownButton, ByVal position As Integer)
         Dim dsGridDataViewKey As String
@@ -386,12 +388,16 @@ Public Class usrNavButtons
             dsGridDataViewKey = Preferences.GetValue(HostFramework.CurrentDatabase & ".Custom" & position.ToString & ".ViewKey")
             dsGridDataDisplayName = Preferences.GetValue(HostFramework.CurrentDatabase & ".Custom" & position.ToString & ".ViewDisplayName")
 
-            ' An empty key also clears Tag, so a click on that slot opens the Arrange dialog.
-            If dsGridDataViewKey = String.Empty Then
+            ' An empty or "(none)" key also clears Tag, so a click on that slot opens the Arrange dialog.
+            If dsGridDataViewKey = String.Empty OrElse dsGridDataViewKey = "(none)" Then
                 btn.Text = "Custom" & position.ToString
                 btn.Tag = String.Empty
             Else
                 btn.Text = dsGridDataDisplayName
+                Dim EntityDescriptor As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, dsGridDataViewKey)
+                If Not EntityDescriptor Is Nothing Then
+                    btn.Text = EntityDescriptor.DisplayName
+                End If
             End If
         Catch ex As Exception
             LogError.Write(ex, "SetButtonText")
@@ -430,9 +436,9 @@ Public Class usrNavButtons
 
     Private Sub btneMarketing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btneMarketing.Click
         Try
-            ' Passes only when the major part of My.Application.Info.Version is 16 or lower and
-            ' the minor part is 1 or higher. For example, 16.1 and 15.2 pass; 16.0 does not.
-            If My.Application.Info.Version.Major <= 16 And My.Application.Info.Version.Minor >= 1 Then
+            ' Passes only when My.Application.Info.Version is 16.1 or later. For example, 16.1
+            ' and 17.0 pass; 16.0 and 15.2 do not.
+            If My.Application.Info.Version >= New Version(16, 1) Then
                 SetAllGray()
                 Me.Cursor = Cursors.WaitCursor
                 Me.ImpactforACT.ShowViewACT()
@@ -451,7 +457,7 @@ Public Class usrNavButtons
 
     Private Sub btneStore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btneStore.Click
         Try
-            If My.Application.Info.Version.Major <= 16 And My.Application.Info.Version.Minor >= 1 Then
+            If My.Application.Info.Version >= New Version(16, 1) Then
                 SetAllGray()
                 Me.Cursor = Cursors.WaitCursor
                 Me.ImpactforACT.ShowViewACT()
@@ -496,6 +502,7 @@ Public Class usrNavButtons
                         LoadPreferences()
                         SizeChanged(Me, Nothing)
                     End If
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception
@@ -717,8 +724,10 @@ Public Class usrNavButtons
                 ' not "TASK.jpg". A read failure is discarded and the current icon stays.
                 imgfile = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & DefaultImageKey.ToUpper & ".jpg"
                 If System.IO.File.Exists(imgfile) Then
-                    Using stream As New IO.FileStream(imgfile, IO.FileMode.Open)
-                        btn.Image = System.Drawing.Bitmap.FromStream(stream)
+                    Using stream As New IO.FileStream(imgfile, IO.FileMode.Open, IO.FileAccess.Read)
+                        Using img As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                            btn.Image = New System.Drawing.Bitmap(img)
+                        End Using
                     End Using
                 End If
             Catch exImage As Exception
