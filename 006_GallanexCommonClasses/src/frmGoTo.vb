@@ -471,7 +471,7 @@ Public Class frmGoTo
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
                 Clipboard.SetText(cboLookupText.SelectedText)
                 Dim currPos As Int32 = cboLookupText.SelectionStart
-                cboLookupText.Text = cboLookupText.Text.Replace(cboLookupText.SelectedText, "")
+                cboLookupText.Text = cboLookupText.Text.Remove(currPos, cboLookupText.SelectionLength)
                 cboLookupText.SelectionStart = currPos
                 e.Handled = True
             End If

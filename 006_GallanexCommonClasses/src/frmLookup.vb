@@ -496,9 +496,7 @@ Public Class frmLookup
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
                 Clipboard.SetText(Me.cboLookupText.SelectedText)
                 Dim Indx As Integer = Me.cboLookupText.SelectionStart
-                ' Replace removes every occurrence of the selected text. For example, selecting
-                ' "a" in "banana" leaves "bnn".
-                Me.cboLookupText.Text = Me.cboLookupText.Text.Replace(Me.cboLookupText.SelectedText, "")
+                Me.cboLookupText.Text = Me.cboLookupText.Text.Remove(Indx, Me.cboLookupText.SelectionLength)
                 Me.cboLookupText.SelectionStart = Indx
                 e.Handled = True
             End If

@@ -202,7 +202,9 @@ Public Class usrNavGallanex
                                 Dim Bmp As Bitmap
 
                                 Using sr As System.IO.Stream = New System.IO.FileStream(imageLoc, IO.FileMode.Open)
-                                    Bmp = Bitmap.FromStream(sr)
+                                    Using img As Image = Image.FromStream(sr)
+                                        Bmp = New Bitmap(img)
+                                    End Using
                                 End Using
 
                                 ' ImageListNav is not cleared here, so each reload appends another
@@ -647,7 +649,7 @@ Public Class usrNavGallanex
 
 
                 'control to set the preferences
-                Me.ImpactforACT.ShowViewCustomWithLookup("act-ui://com.act/application/menu/view/Gallanex.UI.iCustomView_" & Me.cboLookupTables.SelectedItem.ToString, Me.cboLookupTables.SelectedItem.ToString, Me.cboTableFields.SelectedItem.ToString, Me.cboLookupText.Text)
+                Me.ImpactforACT.ShowViewCustomWithLookup("act-ui://com.act/application/menu/view/Gallanex.UI.iCustomView_" & CType(Me.cboLookupTables.SelectedItem, DevExpress.XtraEditors.Controls.ImageComboBoxItem).Value.ToString, CType(Me.cboLookupTables.SelectedItem, DevExpress.XtraEditors.Controls.ImageComboBoxItem).Value.ToString, Me.cboTableFields.SelectedItem.ToString, Me.cboLookupText.Text)
 
 
             ElseIf TypeOf Me.cboTableFields.SelectedItem Is MutableEntityFieldDescriptor Then
@@ -752,7 +754,7 @@ Public Class usrNavGallanex
         If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
             Clipboard.SetText(Me.cboLookupText.SelectedText)
             Dim SelectionBegin As Integer = Me.cboLookupText.SelectionStart
-            Me.cboLookupText.Text = Me.cboLookupText.Text.Replace(Me.cboLookupText.SelectedText, "")
+            Me.cboLookupText.Text = Me.cboLookupText.Text.Remove(SelectionBegin, Me.cboLookupText.SelectionLength)
             Me.cboLookupText.SelectionStart = SelectionBegin
             e.Handled = True
         End If

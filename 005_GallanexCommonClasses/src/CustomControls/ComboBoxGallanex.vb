@@ -801,7 +801,7 @@ Namespace CustomControls
                     'ctrl+x
                     Clipboard.SetText(SelectedText)
                     Dim StartBeforeDelete As Integer = SelectionStart
-                    If SelectedText.Length Then Text = Text.Replace(SelectedText, "")
+                    If SelectedText.Length Then Text = Text.Remove(SelectionStart, SelectionLength)
                     SelectionStart = StartBeforeDelete
                     e.Handled = True
                 End If

@@ -479,7 +479,7 @@ Public Class TextBoxCurrencyGallanex : Inherits System.Windows.Forms.MaskedTextB
                 ' The caret returns to where the removed selection began.
                 Dim TempPos As Integer = Me.SelectionStart
                 If Not Me.SelectedText.Length = 0 Then
-                    Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                    Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 End If
                 Me.SelectionStart = TempPos
                 e.Handled = True

@@ -760,10 +760,8 @@ Namespace CustomControls
                     Dim i As Integer = Me.SelectionStart
 
                     If Me.SelectedText.Length <> 0 Then
-                        ' Replace removes every occurrence of the selected string, not only the
-                        ' selected span. For example, cutting "ab" from "abcab" leaves "c". The
-                        ' caret then goes back to where the selection began.
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        ' The caret then goes back to where the selection began.
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     End If
 
                     Me.SelectionStart = i

@@ -671,7 +671,7 @@ Public Class TextBoxIncrementalGallanex
                     Clipboard.SetText(Me.SelectedText)
                 End If
                 Dim varStartPosition As Integer = Me.SelectionStart
-                If Me.SelectedText.Length Then Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                If Me.SelectedText.Length Then Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 Me.SelectionStart = varStartPosition
                 e.Handled = True
             End If

@@ -565,10 +565,8 @@ Namespace CustomControls
                     ' text, the Catch below logs it, and the text stays unchanged.
                     Clipboard.SetText(Me.SelectedText)
                     Dim lngSelectionStart As Integer = Me.SelectionStart
-                    ' Replace removes every occurrence of the selected text, not only the
-                    ' selection. With "ab ab" and the first "ab" selected, the result is " ". The
-                    ' caret then goes back to where the selection started.
-                    Me.Text = Text.Replace(Me.SelectedText, "")
+                    ' The caret then goes back to where the selection started.
+                    Me.Text = Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     Me.SelectionStart = lngSelectionStart
                     e.Handled = True
                 End If

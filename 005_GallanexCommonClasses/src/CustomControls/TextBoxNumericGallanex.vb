@@ -484,7 +484,7 @@ Namespace CustomControls
                     Dim selidx = Me.SelectionStart
 
                     If Not Me.SelectedText.Length = 0 Then
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
 
                     End If
                     Me.SelectionStart = selidx

@@ -1040,9 +1040,7 @@ Public Class ComboBoxGallanex
                 System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
                 Dim i As Int32 = Me.SelectionStart
                 If Me.SelectedText.Length <> 0 Then
-                    ' Replace removes every occurrence of the selected text, not only the selected
-                    ' span. For example, selecting "1" in "1,101" leaves ",0".
-                    Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                    Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 End If
                 Me.SelectionStart = i
                 e.Handled = True

@@ -1147,7 +1147,7 @@ Public Property ACTSecurity() As String
                 Dim sellocation As Integer = SelectionStart
 
                 If Not SelectedText.Length = 0 Then
-                    Text = Text.Replace(SelectedText, "")
+                    Text = Text.Remove(SelectionStart, SelectionLength)
                 End If
 
                 Me.SelectionStart = sellocation

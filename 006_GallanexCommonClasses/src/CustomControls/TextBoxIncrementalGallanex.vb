@@ -680,9 +680,7 @@ Namespace CustomControls
                     Dim i As Integer = Me.SelectionStart
 
                     If Not (Me.SelectedText Is Nothing OrElse Me.SelectedText.Length = 0) Then
-                        ' Replace removes every occurrence of the selected text. For example,
-                        ' cutting a selected "1" from "101" leaves "0".
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     End If
                     Me.SelectionStart = i
                     e.Handled = True

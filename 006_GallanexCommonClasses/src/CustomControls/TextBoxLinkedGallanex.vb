@@ -678,7 +678,7 @@ Namespace CustomControls
                     Clipboard.SetText(Me.SelectedText)
                     Dim sst As Integer = Me.SelectionStart
                     If SelectedText.Length <> 0 Then
-                        Me.Text = Me.Text.Replace(SelectedText, "")
+                        Me.Text = Me.Text.Remove(SelectionStart, SelectionLength)
                     End If
                     Me.SelectionStart = sst
                     e.Handled = True
@@ -732,7 +732,7 @@ Namespace CustomControls
                     Clipboard.SetText(Me.SelectedText)
                     Dim sst As Integer = Me.SelectionStart
                     If SelectedText.Length <> 0 Then
-                        Me.Text = Me.Text.Replace(SelectedText, "")
+                        Me.Text = Me.Text.Remove(SelectionStart, SelectionLength)
                     End If
                     Me.SelectionStart = sst
                     e.Handled = True

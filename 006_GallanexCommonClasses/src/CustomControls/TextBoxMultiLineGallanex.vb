@@ -417,7 +417,7 @@ Namespace CustomControls
                 If (e.KeyCode = Keys.X) And (e.Modifiers = Keys.Control) Then
                     Clipboard.SetText(Me.SelectedText)
                     Dim start = Me.SelectionStart
-                    Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                    Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     Me.SelectionStart = start
                     e.Handled = True
                 End If

@@ -430,7 +430,7 @@ Namespace CustomControls
                     ' moves the caret.
                     Dim CurrentIndex As Integer = Me.SelectionStart
                     If Me.SelectedText.Length <> 0 Then
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     End If
                     Me.SelectionStart = CurrentIndex
                     e.Handled = True

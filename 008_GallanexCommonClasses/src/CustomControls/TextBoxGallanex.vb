@@ -671,7 +671,7 @@ Namespace CustomControls
                     Dim _startIndex As Integer = Me.SelectionStart
 
                     If Me.SelectedText.Length <> 0 Then
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     End If
                     Me.SelectionStart = _startIndex
                     e.Handled = True

@@ -656,7 +656,7 @@ _Utilities.LogError.Write(ex, "GenerateIncrementalText")
                 'CTRL+X
                 If Me.SelectedText <> String.Empty Then Clipboard.SetText(Me.SelectedText)
                 Dim i As Integer = Me.SelectionStart
-                If Me.SelectedText.Length <> 0 Then Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                If Me.SelectedText.Length <> 0 Then Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 Me.SelectionStart = i
                 e.Handled = True
             End If

@@ -639,7 +639,7 @@ Namespace CustomControls
                         ' The caret position is saved first because assigning Text resets the
                         ' selection.
                         Dim i As Integer = Me.SelectionStart
-                        Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                        Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                         Me.SelectionStart = i
                     End If
                     e.Handled = True

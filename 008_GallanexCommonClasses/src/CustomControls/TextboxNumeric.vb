@@ -510,7 +510,7 @@ Public Class TextBoxNumericGallanex
                 System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
                 Dim selStart As Integer = Me.SelectionStart
                 If (Me.SelectedText.Length() <> 0) Then
-                    Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                    Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 End If
                 Me.SelectionStart = selStart
                 e.Handled = True
@@ -563,7 +563,7 @@ Public Class TextBoxDecimalGallanex
                 System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
                 Dim selStart As Integer = Me.SelectionStart
                 If (Me.SelectedText.Length() <> 0) Then
-                    Me.Text = Me.Text.Replace(Me.SelectedText, "")
+                    Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                 End If
                 Me.SelectionStart = selStart
                 e.Handled = True
