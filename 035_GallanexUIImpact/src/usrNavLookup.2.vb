@@ -228,6 +228,12 @@ Partial Public Class usrNavLookup
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
+            RemoveHandler HostApplication.CurrentContactChanged, New System.EventHandler(AddressOf LookupManager_CurrentContactChanged)
+            RemoveHandler HostApplication.CurrentCompanyChanged, New System.EventHandler(AddressOf LookupManager_CurrentCompanyChanged)
+            RemoveHandler HostApplication.CurrentGroupChanged, New System.EventHandler(AddressOf LookupManager_CurrentGroupChanged)
+            RemoveHandler HostApplication.CurrentOpportunityChanged, New System.EventHandler(AddressOf Me.LookupManager_CurrentOpportunityChanged)
+            RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, New frmSubEntityItemEditGallanex.CustomSubEntityUIEventHandler(AddressOf LookupManager_frmSubEntityItemEditGallanexOpen)
+            RemoveHandler HostApplication.AfterLogon, AddressOf AfterLogon_PrefsChanged
             ' Only the Previous and Favorites layouts are saved. The radius grid's layout is not
             ' kept between sessions. Saving happens only on an explicit dispose, not from a
             ' finalizer.
