@@ -507,6 +507,7 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
             MessageBox.Show(ex.Message.ToString, "Unable to Lookup")
 
         End Try
+        Cursor = Cursors.Default
 
     End Sub
 
@@ -528,9 +529,9 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
             coords.Append("http://maps.google.com/maps?q=")
 
             Dim limitdisplay As Integer = 10
-            Dim limitcounter As Integer = 1
-            ' limitcounter starts at 1 and the loop exits when it reaches 10, so at most nine
-            ' addresses go into the URL. The notice shows whenever the grid has nine or more rows.
+            Dim limitcounter As Integer = 0
+            ' limitcounter starts at 0 and the loop exits when it reaches 10, so at most ten
+            ' addresses go into the URL. The notice shows whenever the grid has ten or more rows.
             For g As Integer = 0 To GridEX_Radius.RowCount - 1
                 ' A null address becomes an empty string because Uri.EscapeDataString throws on
                 ' null. Each address is escaped on its own, and the " ; " separator is appended
