@@ -85,9 +85,9 @@ Partial Public Class usrNavLookup
      ReDim InnerDimensionCriteria(3)
      ' Latitude and longitude bounds go in as strings and form a box: from-latitude to
      ' to-latitude, and from-longitude to to-longitude.
-     InnerDimensionCriteria(0) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.Or, 1, 0, oCriteriaColumnLatitude, ACT.Framework.Lookups.OperatorEnum.OperatorGreaterThanOrEqual, bgECArgs.fromLat.ToString)
-     InnerDimensionCriteria(1) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.Or, 0, 1, oCriteriaColumnLatitude, ACT.Framework.Lookups.OperatorEnum.OperatorSmallerThanOrEqual, bgECArgs.toLat.ToString)
-     InnerDimensionCriteria(2) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.Or, 1, 0, oCriteriaColumnLongitude, ACT.Framework.Lookups.OperatorEnum.OperatorGreaterThanOrEqual, bgECArgs.fromLong.ToString)
+     InnerDimensionCriteria(0) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.And, 1, 0, oCriteriaColumnLatitude, ACT.Framework.Lookups.OperatorEnum.OperatorGreaterThanOrEqual, bgECArgs.fromLat.ToString)
+     InnerDimensionCriteria(1) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.And, 0, 1, oCriteriaColumnLatitude, ACT.Framework.Lookups.OperatorEnum.OperatorSmallerThanOrEqual, bgECArgs.toLat.ToString)
+     InnerDimensionCriteria(2) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.And, 1, 0, oCriteriaColumnLongitude, ACT.Framework.Lookups.OperatorEnum.OperatorGreaterThanOrEqual, bgECArgs.fromLong.ToString)
      InnerDimensionCriteria(3) = New ACT.Framework.Lookups.Criteria(ACT.Framework.Lookups.LogicalOperator.And, 0, 1, oCriteriaColumnLongitude, ACT.Framework.Lookups.OperatorEnum.OperatorSmallerThanOrEqual, bgECArgs.toLong.ToString)
      Dim oLookupContact As ACT.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(InnerDimensionCriteria, True, True)
      GeoContactList = oLookupContact.GetContacts(Nothing)
@@ -110,8 +110,9 @@ Partial Public Class usrNavLookup
    End If
    ' The current contact is not counted when it falls inside its own radius. IndexOfKey gives -1
    ' when it is absent.
-   Dim iCount As Integer = GeoContactList.Count
-   If GeoContactList.IndexOfKey(HostApplication.ApplicationState.CurrentContact.ID) <> -1 Then iCount = iCount - 1
+   Dim iCount As Integer = 0
+   If GeoContactList IsNot Nothing Then iCount = GeoContactList.Count
+   If GeoContactList IsNot Nothing AndAlso GeoContactList.IndexOfKey(HostApplication.ApplicationState.CurrentContact.ID) <> -1 Then iCount = iCount - 1
    Select Case CultureDistanceUnit
      Case DistanceUnit.Miles
        lblNumberOfUnits.Text = iCount.ToString("n0") & " found in " & uitbarNumberOfUnits.Value.ToString & " miles by postal code"
@@ -123,7 +124,7 @@ Partial Public Class usrNavLookup
        lblNumberOfUnits.Text = iCount.ToString("n0") & " found in " & uitbarNumberOfUnits.Value.ToString & " miles by postal code"
    End Select
    ' Enabled only when the lookup returned at least two contacts.
-   btnLookup.Enabled = ((GeoContactList.Count - 1) > 0)
+   btnLookup.Enabled = (GeoContactList IsNot Nothing AndAlso (GeoContactList.Count - 1) > 0)
    Cursor = Cursors.Default
  End Sub
 
@@ -303,8 +304,8 @@ Partial Public Class usrNavLookup
            End If
          Next
          oDSFavorites.Tables(0).AcceptChanges()
-         GridEX_Previous.Refetch()
-         GridEX_Previous.Refresh()
+         GridEX_Favorites.Refetch()
+         GridEX_Favorites.Refresh()
          Call oDSFavorites.WriteXml(xmlFileNameFavoriteLookups, XmlWriteMode.WriteSchema)
      End Select
    Catch ex As Exception
