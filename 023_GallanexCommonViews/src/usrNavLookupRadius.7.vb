@@ -214,6 +214,7 @@ Partial Public Class usrNavLookupRadius
                         oFrm.ShowDialog(Me.GridEX_Previous)
                     Case Utilities.GallanexEnumorators.NavPanelName.Default
                 End Select
+                oFrm.Dispose()
 
             Case mnuGrid_ColumnHeaders.Key
                 Select Case Me.CurrentPanelName
@@ -277,7 +278,7 @@ Partial Public Class usrNavLookupRadius
                                     If IO.File.Exists(iconFileName) = True Then
                                         ' The image is decoded and converted while the stream is
                                         ' still open.
-                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open)
+                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                                             e.Row.Cells("Icon").Image = Gallanex.Common.Utilities.Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Bitmap.FromStream(fs), System.Drawing.Bitmap))
                                         End Using
                                     End If
@@ -301,7 +302,7 @@ Partial Public Class usrNavLookupRadius
                                 Try
                                     iconFileName = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & CStr(e.Row.Cells("LookupType").Value).ToUpper & ".jpg"
                                     If IO.File.Exists(iconFileName) = True Then
-                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open)
+                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                                             e.Row.Cells("Icon").Image = Gallanex.Common.Utilities.Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Bitmap.FromStream(fs), System.Drawing.Bitmap))
                                         End Using
                                     End If
@@ -378,7 +379,7 @@ Partial Public Class usrNavLookupRadius
                                 Try
                                     iconFileName = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & CStr(e.Row.Cells("LookupType").Value).ToUpper & ".jpg"
                                     If IO.File.Exists(iconFileName) = True Then
-                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open)
+                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                                             e.Row.Cells("Icon").Image = Gallanex.Common.Utilities.Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Bitmap.FromStream(fs), System.Drawing.Bitmap))
                                         End Using
                                     End If
@@ -401,7 +402,7 @@ Partial Public Class usrNavLookupRadius
                                 Try
                                     iconFileName = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & CStr(e.Row.Cells("LookupType").Value).ToUpper & ".jpg"
                                     If IO.File.Exists(iconFileName) = True Then
-                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open)
+                                        Using fs As New IO.FileStream(iconFileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                                             e.Row.Cells("Icon").Image = Gallanex.Common.Utilities.Images.ConvertBitmap32toBitmap16(CType(System.Drawing.Bitmap.FromStream(fs), System.Drawing.Bitmap))
                                         End Using
                                     End If

@@ -406,7 +406,7 @@ Public Class frmNavButtonsArrange
             Try
                 Dim Filepath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & CType(lbVisible.SelectedItem, Utilities.Objects.ObjectNamed).Value.ToString & ".jpg"
                 If IO.File.Exists(Filepath) = True Then
-                    Using fs As New FileStream(Filepath, FileMode.Open)
+                    Using fs As New FileStream(Filepath, FileMode.Open, FileAccess.Read)
                         Using img As Image = Image.FromStream(fs)
                             btnImage.Image = New System.Drawing.Bitmap(img)
                         End Using

@@ -201,7 +201,7 @@ Public Class usrNavGallanex
                             Try
                                 Dim Bmp As Bitmap
 
-                                Using sr As System.IO.Stream = New System.IO.FileStream(imageLoc, IO.FileMode.Open)
+                                Using sr As System.IO.Stream = New System.IO.FileStream(imageLoc, IO.FileMode.Open, IO.FileAccess.Read)
                                     Using img As Image = Image.FromStream(sr)
                                         Bmp = New Bitmap(img)
                                     End Using

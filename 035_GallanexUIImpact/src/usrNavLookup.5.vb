@@ -60,6 +60,7 @@ Partial Public Class usrNavLookup
                     Case PanelName.Radius
 
                 End Select
+                oFrm.Dispose()
             Case Me.mnuGrid_ColumnHeaders.Key
 
                 Select Case CurrentPanelName
@@ -124,7 +125,7 @@ Partial Public Class usrNavLookup
                         sPath = HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" + CStr(e.Row.Cells("LookupType").Value).ToUpper + ".jpg"
                         If System.IO.File.Exists(sPath) Then
 
-                            fs = New System.IO.FileStream(sPath, IO.FileMode.Open)
+                            fs = New System.IO.FileStream(sPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                             Try
                                 ' The image is read and converted before the Finally block
                                 ' disposes the stream. The stream is disposed even if decoding
@@ -215,7 +216,7 @@ Partial Public Class usrNavLookup
                             sPath = HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" + CStr(e.Row.Cells("LookupType").Value).ToUpper + ".jpg"
                             If System.IO.File.Exists(sPath) Then
 
-                                fs = New System.IO.FileStream(sPath, IO.FileMode.Open)
+                                fs = New System.IO.FileStream(sPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
                                 Try
                                     e.Row.Cells("Icon").Image = Common.Utilities.Images.ConvertBitmap32toBitmap16(Bitmap.FromStream(fs))
                                 Finally
@@ -295,7 +296,7 @@ Partial Public Class usrNavLookup
                 ' tracking field are added to the list.
                 sFieldToTrack = Preferences.GetValue(HostFramework.CurrentDatabase + ".Custom." + sSubEntityItemType + ".NavTrackField")
 
-                If sFieldToTrack IsNot String.Empty Then
+                If Not String.IsNullOrEmpty(sFieldToTrack) Then
 
                     CustomFieldToTrack = Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString(sFieldToTrack, DirectCast(sender, Common.Classes.frmSubEntityItemEditGallanex).GetEntityManager)
 
