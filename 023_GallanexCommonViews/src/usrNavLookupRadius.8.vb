@@ -313,8 +313,8 @@ Partial Public Class usrNavLookupRadius
                     newRow("FullName") = HostApplication.ApplicationState.CurrentOpportunity.Name
                     newRow("CompanyName") = HostApplication.ApplicationState.CurrentOpportunity.ContactNames
                     ' For opportunities, the Phone column holds days open and the estimated
-                    ' close time rather than a phone number.
-                    newRow("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString() & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToLongTimeString()
+                    ' close date rather than a phone number.
+                    newRow("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString() & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToShortDateString()
                     newRow("LookupDate") = DateTime.Now
                     newRow("DisplayTime") = newRow("LookupDate").toshorttimestring.ToString().ToLower()
                     newRow("DisplayName") = newRow("CompanyName").ToString() & " [" & newRow("FullName").ToString() & " ]"

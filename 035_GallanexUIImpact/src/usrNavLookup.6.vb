@@ -57,7 +57,7 @@ Partial Public Class usrNavLookup
                     Dim drNew As DataRow = oDSLookups.Tables(0).NewRow
                     drNew.Item("FullName") = HostApplication.ApplicationState.CurrentOpportunity.Name
                     drNew.Item("CompanyName") = HostApplication.ApplicationState.CurrentOpportunity.ContactNames
-                    drNew.Item("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString("no") & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToLongTimeString
+                    drNew.Item("Phone") = HostApplication.ApplicationState.CurrentOpportunity.DaysOpen.ToString("n0") & " " & HostApplication.ApplicationState.CurrentOpportunity.EstimatedCloseDate.ToShortDateString
                     drNew.Item("LookupDate") = Date.Now
                     drNew.Item("DisplayTime") = drNew.Item("LookupDate").toshorttimestring.ToString.ToLower
 
