@@ -65,7 +65,7 @@ Public Class usrTabControlOpportunity
     End Sub
 
     Public Sub DisposeView()
-        UsrViewOpportunityList.Dispose()
+        If UsrViewOpportunityList IsNot Nothing Then UsrViewOpportunityList.Dispose()
     End Sub
 
 #End Region
