@@ -95,7 +95,7 @@ Public Class ContactUIManager
 
                                    Select Case oField.ACTFieldType
                                        Case Database.FieldDataType.Phone
-                                           If ACTAPPFunctions.FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) IsNot Nothing Then Exit Select
+                                           If ACTAPPFunctions.FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) IsNot Nothing Then Exit Select
                                            If PhoneAllow Then
                                                Dim btnGallanexPickerButton As New System.Windows.Forms.Button
                                                btnGallanexPickerButton.BackColor = System.Drawing.SystemColors.Control
@@ -124,9 +124,7 @@ Public Class ContactUIManager
                                                btn.BringToFront()
                                                ' The text box and four levels of its containers
                                                ' each shrink by the button's 24 pixel width, so the
-                                               ' field does not run under the button. Each call
-                                               ' adds a button and shrinks again, so the width loss
-                                               ' builds up with repeated calls.
+                                               ' field does not run under the button.
                                                ctrlTextBox.Width -= 24
                                                ctrlTextBox.Parent.Width -= 24
                                                ctrlTextBox.Parent.Parent.Width -= 24
@@ -135,7 +133,7 @@ Public Class ContactUIManager
                                            End If
                                        Case Database.FieldDataType.Email
                                            'Email
-                                           If ACTAPPFunctions.FindControlByName("UiBtnGallanexCalculator" & FieldName, ParentNuPickList.Parent) Is Nothing Then
+                                           If ACTAPPFunctions.FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) Is Nothing Then
                                                If EmailAllow Then
                                                    Dim btnGallanexPickerButton As New System.Windows.Forms.Button
                                                    btnGallanexPickerButton.BackColor = System.Drawing.SystemColors.Control
@@ -184,10 +182,9 @@ Public Class ContactUIManager
 				' FieldName is read at run time through CObj, because the picklist is only
 				' known as Control here.
 				If ctrlChild.ToString = "Act.UI.PickList.NuPicklistControl" Then RemoveHandlerForPickList(ctrlChild, CObj(ctrlChild).FieldName, ctrlChild)
-				' The length test only filters before the prefix test; the prefix itself is 22
-				' characters.
+				' The length test only filters before the prefix tests.
 				If ctrlChild.Name.Length > 20 Then
-					If ctrlChild.Name.StartsWith("UiBtnGallanexCalculator") Then
+					If ctrlChild.Name.StartsWith("UiBtnGallanexCalculator") OrElse ctrlChild.Name.StartsWith("UiBtnGallanexPhone") OrElse ctrlChild.Name.StartsWith("UiBtnGallanexEmail") Then
 						ArraySelect.Add(ctrlChild)
 					End If
 				End If
@@ -206,6 +203,15 @@ Public Class ContactUIManager
 	Private Sub RemoveHandlerForPickList(ByVal ctrlPickList As Control, ByVal FieldName As String, ByVal ParentNuPickList As Control)
 		Try
 			For Each ctrlTextBox As Control In ctrlPickList.Controls
+				' The field's button is removed by the caller, so the field and its four ancestors
+				' get back the 24 pixels NuPicklistControlAddHandler took from them.
+				If TypeOf ctrlTextBox Is System.Windows.Forms.TextBox AndAlso (ACTAPPFunctions.FindControlByName("UiBtnGallanexPhone" & FieldName, ParentNuPickList.Parent) IsNot Nothing OrElse ACTAPPFunctions.FindControlByName("UiBtnGallanexEmail" & FieldName, ParentNuPickList.Parent) IsNot Nothing) Then
+					ctrlTextBox.Width += 24
+					ctrlTextBox.Parent.Width += 24
+					ctrlTextBox.Parent.Parent.Width += 24
+					ctrlTextBox.Parent.Parent.Parent.Width += 24
+					ctrlTextBox.Parent.Parent.Parent.Parent.Width += 24
+				End If
 				If ctrlPickList.HasChildren Then RemoveHandlerForPickList(ctrlTextBox, FieldName, ParentNuPickList)
 			Next
 		Catch ex As Exception
@@ -246,6 +252,7 @@ Public Class ContactUIManager
 			Dim bmp As New Bitmap(24, 24)
 			Dim g As Graphics = Graphics.FromImage(bmp)
 			g.DrawImage(bImage, 0, 0, bmp.Width + 1, bmp.Height + 1)
+			g.Dispose()
 			DirectCast(sender, CommandBarLabel).Image = bmp
 		End If
 	End Sub
@@ -343,11 +350,14 @@ Public Class ContactUIManager
 
 					' The template is merged into the temp folder as HTM, and then only the
 					' message body is taken from it.
-					Dim strTempHtmPathName As String = CurrentDocuments.GetMessageBodyFromHTML(CurrentDocuments.MergeTemplate(templateName, Path.GetTempPath, FileFullNamePath, TemplateFormatSuffix))
+					Try
+						Dim strTempHtmPathName As String = CurrentDocuments.GetMessageBodyFromHTML(CurrentDocuments.MergeTemplate(templateName, Path.GetTempPath, FileFullNamePath, TemplateFormatSuffix))
 
-					Common.DocEngine.Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, strTempHtmPathName, CurrentDocuments.EmailSubjectLine, True, False, False, Nothing, True)
-					CurrentDocuments.ProgressBarClose()
-					CurrentDocuments.Dispose(True)
+						Common.DocEngine.Email.SendEmailviaOutLook(HostApplication.ApplicationState.CurrentContact, strTempHtmPathName, CurrentDocuments.EmailSubjectLine, True, False, False, Nothing, True)
+					Finally
+						CurrentDocuments.ProgressBarClose()
+						CurrentDocuments.Dispose(True)
+					End Try
 			End Select
 		Catch ex As Exception
 			LogError.Write(ex, "OnMenuItemClick")
