@@ -164,6 +164,7 @@ Partial Public Class ImpactforACT
                             g16.DrawLine(Pens.Lime, 1, 12, 14, 12)
                         End If
                         g16.DrawLine(Pens.Lime, 1, 14, 14, 14)
+                        g16.Dispose()
 
                         'Graphics for the 32x32 bitmap
                         Dim g As Graphics = Graphics.FromImage(bmp)
@@ -200,18 +201,22 @@ Partial Public Class ImpactforACT
                         End If
                         g.DrawLine(Pens.Lime, 1, 28, 30, 28)
                         g.DrawLine(Pens.Lime, 1, 29, 30, 29)
+                        g.Dispose()
 
-                        ' The label is recorded before the button is built, so if construction
-                        ' fails below, the same MB value is not repainted until the reading
-                        ' changes.
+                        ' The label is recorded before the button is built; if construction
+                        ' fails below, it is cleared so the same MB value is repainted next time.
                         CurrentMemoryUsageString = LabelText
 
                         Dim cmdButton As CommandBarButton
                         Try
                             cmdButton = New Act.UI.Core.CommandBarButton(LabelText, LabelText, Nothing, urn, bmp, bmp16)
                         Catch ex As Exception
-                            ' Leaving here also skips re-enabling the refresh timer further down.
-                            Exit Sub
+                            ' The error passes to the outer handler, which logs it; the refresh
+                            ' timer is still re-enabled further down.
+                            CurrentMemoryUsageString = String.Empty
+                            bmp.Dispose()
+                            bmp16.Dispose()
+                            Throw
                         End Try
                         ' An unrecognised style leaves the button with its default display style.
                         Select Case PreferencesMemory.GetValue("ToolBarDisplayStyle")
