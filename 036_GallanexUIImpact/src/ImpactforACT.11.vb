@@ -137,6 +137,7 @@ Partial Public Class ImpactforACT
                 ' OrderID order.
                 varMathDSHasRows = oDSMathFunctions.Tables(0).Select("", "OrderID")
                 Dim I As Integer
+                Dim OriginalNewValue As Object = NewValue
 
                 For I = 0 To varMathDSHasRows.Length - 1
 
@@ -150,7 +151,7 @@ Partial Public Class ImpactforACT
 
                         Dim OverRideField As String = String.Empty
 
-                        If Not varOverRideField Is Nothing Then
+                        If Not String.IsNullOrEmpty(varOverRideField) Then
 
                             ' The override setting is stored as a bracketed token. Only the
                             ' text between the first "[" and the first "]" is used, so
@@ -191,6 +192,7 @@ Partial Public Class ImpactforACT
 
                                 Dim FinalExpression As String = MathDR("Formula")
                                 Dim SaveResults As Boolean = True
+                                NewValue = OriginalNewValue
                                 Dim oMathSavedResultField_ContactFieldDescriptor As ContactFieldDescriptor = Nothing
                                 Dim SavedResultField As String = MathDR("ResultField")
                                 ' The result field uses the same bracket extraction as the
@@ -235,6 +237,8 @@ Partial Public Class ImpactforACT
 
                                         If Not FieldNameValue Is Nothing Then
 
+                                            NewValue = OriginalNewValue
+
                                             If CType(FieldNameValue, MutableEntityFieldDescriptor).GetValue(HostApplication.ApplicationState.CurrentContact) IsNot Nothing Then
 
                                                 ' Substituted values are formatted by the result
@@ -242,16 +246,18 @@ Partial Public Class ImpactforACT
                                                 ' Numeric results get digits only, date and time
                                                 ' results get #-delimited literals, and any other
                                                 ' result type gets a double-quoted string.
-                                                If oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Numeric Or _
+                                                If oMathSavedResultField_ContactFieldDescriptor IsNot Nothing AndAlso _
+                                                    (oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Numeric Or _
                                                     oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Integer Or _
-                                                    oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Money Then
+                                                    oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Money) Then
                                                     ReplaceWhat = Strings.StripNonNumeric(CStr(CType(FieldNameValue, MutableEntityFieldDescriptor).GetValue(HostApplication.ApplicationState.CurrentContact)))
                                                     If NewValue = String.Empty Then NewValue = "0"
                                                     NewValue = Strings.StripNonNumeric(NewValue.ToString)
-                                                ElseIf oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.SmallDateTime Or _
+                                                ElseIf oMathSavedResultField_ContactFieldDescriptor IsNot Nothing AndAlso _
+                                                    (oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.SmallDateTime Or _
                                                      oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Timeless Or _
                                                     oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.Time Or _
-                                                     oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.DateTime Then
+                                                     oMathSavedResultField_ContactFieldDescriptor.ACTFieldType = FieldDataType.DateTime) Then
                                                     ReplaceWhat = "#" + CType(FieldNameValue, MutableEntityFieldDescriptor).GetValue(HostApplication.ApplicationState.CurrentContact) + "#"
                                                     ' An empty new value becomes a noon time literal. It
                                                     ' is then wrapped again on the next line, and the
@@ -471,23 +477,23 @@ Partial Public Class ImpactforACT
                     ' value leaves the colour unchanged.
                     Dim CalculationType As Integer = Math_GetFieldCalculationType(CustomFieldDescriptorHeading)
 
+                    Select Case CalculationType
+
+                        Case 0
+
+                            o.BackColor = Preferences.FormulaResultsActiveBackground
+
+                        Case 1
+
+                            o.BackColor = Preferences.FormulaFieldActiveBackground
+
+                        Case -1
+
+                        Case Else
+
+                    End Select
+
                     For Each j As Control In o.Controls
-
-                        Select Case CalculationType
-
-                            Case 0
-
-                                o.BackColor = Preferences.FormulaResultsActiveBackground
-
-                            Case 1
-
-                                o.BackColor = Preferences.FormulaFieldActiveBackground
-
-                            Case -1
-
-                            Case Else
-
-                        End Select
 
                         If o.HasChildren Then
 
