@@ -81,7 +81,7 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:      " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      Value.ToString = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      Value.ToString = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -113,7 +113,7 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:      " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      Value.ToString = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      Value.ToString = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -146,7 +146,7 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:      " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      Value.ToDecimal = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      Value.ToDecimal = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -175,14 +175,14 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:      " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      objResults.ToDecimal = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      objResults.ToDecimal = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
                     '--- Integer
                 Case Act.Framework.Database.FieldDataType.Integer
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> String.Empty Then
                             Dim value As Integer = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 ' The text is parsed as Decimal and rounded half to even before
@@ -210,14 +210,14 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:       " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      Value.ToInt32 = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      Value.ToInt32 = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
                     '--- Boolean
                 Case Act.Framework.Database.FieldDataType.Boolean
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> String.Empty Then
                             Dim value As Boolean = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 Select Case objResults.ToString.ToUpper
@@ -250,7 +250,7 @@ Partial Public Class ImpactforACT
                                                                                     IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) & vbCr & _
                                                                                     "ACT Field Type:       " & ResultsFieldDescriptor.ACTFieldType.ToString & vbCr & _
                                                                                     "SQL Field Name:      " & ResultsFieldDescriptor.Name & vbCr & vbCr & _
-                                                                                    "SetValue Type :      Value.ToBoolean = " & objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                                    "SetValue Type :      Value.ToBoolean = " & If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -271,9 +271,10 @@ Partial Public Class ImpactforACT
             thisContact.Update() 'Syncs the record to the database...
 
         Catch ex As Exception
-            ' Failures here, including a failed Update, are only logged, and the function still
-            ' returns True.
+            ' Failures here, including a failed Update, are logged, and the function returns
+            ' False.
             LogError.Write(ex, "UpdateMathFieldResultsContact")
+            Return False
         End Try
 
         Return True

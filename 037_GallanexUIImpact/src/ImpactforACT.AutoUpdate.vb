@@ -76,7 +76,7 @@ Partial Public Class ImpactforACT
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToString = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToString = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -108,7 +108,7 @@ Partial Public Class ImpactforACT
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToString = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToString = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -138,7 +138,7 @@ Partial Public Class ImpactforACT
                             ResultsFieldDescriptor.SetValue(Me.HostApplication.ApplicationState.CurrentContact, Nothing)
                         End If
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToDecimal = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToDecimal = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -166,7 +166,7 @@ Partial Public Class ImpactforACT
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      objResults.ToDecimal = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:      " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      objResults.ToDecimal = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -200,7 +200,7 @@ Partial Public Class ImpactforACT
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:       " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToInt32 = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:       " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToInt32 = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
@@ -235,7 +235,7 @@ Partial Public Class ImpactforACT
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:       " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToBoolean = " + objResults.GetType.ToString, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Error SetValue: Could not update the results field." + vbCr + vbCr + "ACT Field Alias:     " + IIf(ResultsFieldDescriptor.Alias <> Nothing, ResultsFieldDescriptor.Alias, ResultsFieldDescriptor.ColumnName) + vbCr + "ACT Field Type:       " + ResultsFieldDescriptor.ACTFieldType.ToString + vbCr + "SQL Field Name:      " + ResultsFieldDescriptor.Name + vbCr + vbCr + "SetValue Type :      Value.ToBoolean = " + If(objResults Is Nothing, "Nothing", objResults.GetType.ToString), "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return False
                     End Try
 
