@@ -166,7 +166,7 @@ Partial Public Class ImpactforACT
             ' is set up skips the modal dialog. ShowDialog blocks this thread until the form
             ' closes.
             If System.Threading.Thread.CurrentThread.ThreadState = Threading.ThreadState.Running Then
-                Dim fd As New Gallanex.Common.Utilities.frmProgressBar
+                Using fd As New Gallanex.Common.Utilities.frmProgressBar
                 If System.Threading.Thread.CurrentThread.ThreadState = Threading.ThreadState.Running Then
                     fd.ProgressBar1.Style = ProgressBarStyle.Marquee
                 End If
@@ -182,6 +182,7 @@ Partial Public Class ImpactforACT
                 If System.Threading.Thread.CurrentThread.ThreadState = Threading.ThreadState.Running Then
                     fd.ShowDialog()
                 End If
+                End Using
             End If
 
         Catch ThreadAbortException As Threading.ThreadAbortException
