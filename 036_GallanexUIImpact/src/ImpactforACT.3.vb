@@ -55,6 +55,12 @@ Partial Public Class ImpactforACT
                 'try finding the navbar
                 UltraExplorerBar = CType(ACTAPPFunctions.FindControl("ultraExplorerBar1", HostApplication), Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)
 
+                'not found yet, so search again on the next tick
+                If UltraExplorerBar Is Nothing Then
+                    tmrRefreshNavBar.Enabled = True
+                    Exit Sub
+                End If
+
                 ' add handler for current views and splitting of navbars
 
                 AddHandler UltraExplorerBar.GroupClick, AddressOf ImpactforACT_UltraExplorerBar_GroupClick
@@ -247,12 +253,14 @@ Partial Public Class ImpactforACT
         End If
 
         RemoveHandler HostApplication.CurrentViewChanged, AddressOf HostApplication_CurrentViewChanged
+        RemoveHandler HostApplication.ViewLoaded, AddressOf HostApplication_ViewLoaded
 
         'remove the toolkitICommand message-process hooks for all the other forms
         If AllowCustonContactForm Then
             RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated 'all forms active
         End If
 
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
         RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
         RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
         RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
@@ -485,7 +493,7 @@ Partial Public Class ImpactforACT
     Private Sub AddhandlersContacts()
 
         'remove handlers
-        RemovehandlersTasks()
+        RemovehandlersContacts()
 
         'add navigation commands to global toolbar
 
