@@ -488,6 +488,7 @@ Partial Public Class ImpactforACT
 
                     AddHandler usrAboutTasks.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewTaskList.OpenAbout()
+                    RemoveHandler usrAboutTasks.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewTaskList.LoadPreferences()
 
                 Case GallanexEnumorators.PluginMode.ViewItemsCustom
@@ -499,6 +500,7 @@ Partial Public Class ImpactforACT
 
                     AddHandler usrAboutCalendar.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewCalendar.OpenAbout("")
+                    RemoveHandler usrAboutCalendar.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewCalendar.LoadPreferences(UsrViewCalendar)
 
                 Case GallanexEnumorators.PluginMode.OpportunityList
@@ -510,6 +512,7 @@ Partial Public Class ImpactforACT
 
                     AddHandler usrAboutOpportunity.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewOpportunityList.OpenAbout()
+                    RemoveHandler usrAboutOpportunity.PreferencesSaved, AddressOf PreferencesSaved
                     UsrViewOpportunityList.LoadPreferences()
 
             End Select

@@ -302,6 +302,7 @@ Implements IPlugin
 					If Me.UsrViewTaskList Is Nothing Then CreateCustomViewTaskList(False)
 					AddHandler usrAboutTasks.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewTaskList.OpenAbout()
+					RemoveHandler usrAboutTasks.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewTaskList.LoadPreferences()
 				Case GallanexEnumorators.PluginMode.Calendar_Dated_Based
 
@@ -310,11 +311,13 @@ Implements IPlugin
 					If Me.UsrViewCalendar Is Nothing Then CreateCustomViewCalendarView(False)
 					AddHandler usrAboutCalendar.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewCalendar.OpenAbout("")
+					RemoveHandler usrAboutCalendar.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewCalendar.LoadPreferences(UsrViewCalendar)
 				Case GallanexEnumorators.PluginMode.OpportunityList
 					If Me.UsrViewOpportunityList Is Nothing Then CreateCustomViewOpportunityList(False)
 					AddHandler usrAboutOpportunity.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewOpportunityList.OpenAbout()
+					RemoveHandler usrAboutOpportunity.PreferencesSaved, AddressOf PreferencesSaved
 					Me.UsrViewOpportunityList.LoadPreferences()
 			End Select
 		Catch ex As Exception
