@@ -72,7 +72,12 @@ Partial Public Class ImpactforACT
                     ' The custom logo replaces the panel picture only when the file exists in
                     ' the Plugins folder under the startup path.
                     If System.IO.File.Exists(oPath) Then
-                        CType(ACTAPPFunctions.FindControl("brandingTablePanel", HostApplication).Controls.Item(0), PictureBox).Image = New Bitmap(oPath)
+                        Dim oPicture As PictureBox = CType(ACTAPPFunctions.FindControl("brandingTablePanel", HostApplication).Controls.Item(0), PictureBox)
+                        Dim oldImage As Image = oPicture.Image
+                        Using oFileImage As New Bitmap(oPath)
+                            oPicture.Image = New Bitmap(oFileImage)
+                        End Using
+                        If oldImage IsNot Nothing Then oldImage.Dispose()
                     End If
                 End If
             End If
@@ -172,6 +177,8 @@ Partial Public Class ImpactforACT
                     HostApplication_CurrentViewChangedToTasks()
                 Case "Act.UI.IReportListView"
                     HostApplication_CurrentViewChangedToReports()
+            End Select
+            Select Case HostApplication.CurrentViewName
                 Case "Act.UI.IContactDetailView", "Act.UI.ICompanyDetailView", "Act.UI.IGroupDetailView", "Act.UI.IOpportunityDetailView"
                     ImpactDetailsViewUpdate(False) ' only update toolbar
             End Select
@@ -305,7 +312,7 @@ Partial Public Class ImpactforACT
                         Case "Act.UI.IOpportunityView"
                             Preferences.SetValue(StartupRememberViewName, "Opportunity")
                         Case "Act.UI.IOpportunityListView"
-                            Preferences.SetValue(StartupRememberViewName, "OpportunityList")
+                            Preferences.SetValue(StartupRememberViewName, "Opportunity.List")
                         Case "Act.UI.ITaskView"
                             Preferences.SetValue(StartupRememberViewName, "Task.List")
                     End Select

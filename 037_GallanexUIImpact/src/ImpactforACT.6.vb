@@ -326,7 +326,7 @@ Partial Public Class ImpactforACT
 								Preferences.SetValue(RememberView, "Opportunity")
 
 							Case "Act.UI.IOpportunityListView"
-								Preferences.SetValue(RememberView, "OpportunityList")
+								Preferences.SetValue(RememberView, "Opportunity.List")
 
 							Case "Act.UI.ITaskView"
 								Preferences.SetValue(RememberView, "Task.List")
