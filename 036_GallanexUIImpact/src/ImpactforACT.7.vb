@@ -51,8 +51,8 @@ Partial Public Class ImpactforACT
                 Dim loView As Control = FindControl("usrViewCompanyList", oGrid.Parent)
                 ' The view is found by its Name in the grid's parent, so the custom control's Name
                 ' must equal "usrViewCompanyList". If it is already there, it is only refreshed
-                ' and not added again.
-                If loView Is Nothing OrElse loView.IsDisposed Then
+                ' and not added again, unless the float preference is on.
+                If loView Is Nothing OrElse loView.IsDisposed OrElse loFormFloat Then
                     'Do we already have an instance of the company list view?
                     If usrViewCompanyList Is Nothing OrElse usrViewCompanyList.IsDisposed Then
                         'If not create one.
@@ -71,6 +71,7 @@ Partial Public Class ImpactforACT
                         ' Company handlers are attached only while docked. Floating detaches them,
                         ' so host events do not drive the floating view through them.
                         RemovehandlersCompanies()
+                        usrViewCompanyList.Visible = True
                         If oFormContainerCompanyList Is Nothing OrElse oFormContainerCompanyList.IsDisposed Then
                             oFormContainerCompanyList = New frmContainer(HostApplication, HostFramework, usrViewCompanyList, "Impact - Company List Plus")
                             ' A control has only one parent, so adding it here also takes it out
@@ -82,6 +83,7 @@ Partial Public Class ImpactforACT
                             ' the box on the active desktop without an owner window.
                             MessageBox.Show("The company list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerCompanyList.Controls.Add(usrViewCompanyList)
                             oFormContainerCompanyList.Show()
                         End If
                     End If
@@ -134,7 +136,7 @@ Partial Public Class ImpactforACT
                 Dim oCalendar As Object = FindControl("calUI", HostApplication.CurrentView)
                 Dim loView As Control = FindControl("UsrViewCalendar", oCalendar.Parent)
 
-                If loView Is Nothing OrElse loView.IsDisposed Then
+                If loView Is Nothing OrElse loView.IsDisposed OrElse loFormFloat Then
                     'Do we already have an instance of the calendar view?
                     If UsrViewCalendar Is Nothing OrElse UsrViewCalendar.IsDisposed Then
                         'If not create one.
@@ -148,12 +150,14 @@ Partial Public Class ImpactforACT
                         UsrViewCalendar.RefreshCalendar()
                     Else
                         RemovehandlersCalendar()
+                        UsrViewCalendar.Visible = True
                         If oFormContainerCalendar Is Nothing OrElse oFormContainerCalendar.IsDisposed Then
                             oFormContainerCalendar = New frmContainer(HostApplication, HostFramework, UsrViewCalendar, "Impact - Calendar View Plus")
                             oFormContainerCalendar.Controls.Add(UsrViewCalendar)
                             oFormContainerCalendar.Show()
                             MessageBox.Show("The calendar is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerCalendar.Controls.Add(UsrViewCalendar)
                             oFormContainerCalendar.Show()
                         End If
                     End If
@@ -197,7 +201,7 @@ Partial Public Class ImpactforACT
                 ' The task list grid is named "theGrid" in the host view.
                 Dim oGrid As Object = FindControl("theGrid", HostApplication.CurrentView)
                 Dim loView As Control = FindControl("UsrViewTaskList", oGrid.Parent)
-                If loView Is Nothing OrElse loView.IsDisposed Then
+                If loView Is Nothing OrElse loView.IsDisposed OrElse loFormFloat Then
                     'Do we already have an instance of the task list view?
                     If UsrViewTaskList Is Nothing OrElse UsrViewTaskList.IsDisposed Then
                         'If not create one.
@@ -212,12 +216,14 @@ Partial Public Class ImpactforACT
                         UsrViewTaskList.BindSelectorsFirstTime()
                     Else
                         RemovehandlersTasks()
+                        UsrViewTaskList.Visible = True
                         If oFormContainerTaskList Is Nothing OrElse oFormContainerTaskList.IsDisposed Then
                             oFormContainerTaskList = New frmContainer(HostApplication, HostFramework, UsrViewTaskList, "Impact - Task List Plus")
                             oFormContainerTaskList.Controls.Add(UsrViewTaskList)
                             oFormContainerTaskList.Show()
                             MessageBox.Show("The task list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerTaskList.Controls.Add(UsrViewTaskList)
                             oFormContainerTaskList.Show()
                         End If
                     End If
@@ -258,7 +264,7 @@ Partial Public Class ImpactforACT
                 loFormFloat = IIf(PreferencesOpportunityList.GetValue("FormFloat").ToString.ToUpper = "TRUE", True, False)
                 Dim oGrid As Object = FindControl("oppGrid", HostApplication.CurrentView)
                 Dim loView As Control = FindControl("UsrViewOpportunityList", oGrid.Parent)
-                If loView Is Nothing OrElse loView.IsDisposed Then
+                If loView Is Nothing OrElse loView.IsDisposed OrElse loFormFloat Then
                     'Do we already have an instance of the usrviewopportunitylist?
                     If UsrViewOpportunityList Is Nothing OrElse UsrViewOpportunityList.IsDisposed Then
                         'If not create one.
@@ -274,12 +280,14 @@ Partial Public Class ImpactforACT
                         UsrViewOpportunityList.RefreshOpportunityListPlus()
                     Else
                         RemovehandlersOpportunities()
+                        UsrViewOpportunityList.Visible = True
                         If oFormContainerOpportunityList Is Nothing OrElse oFormContainerOpportunityList.IsDisposed Then
                             oFormContainerOpportunityList = New frmContainer(HostApplication, HostFramework, UsrViewOpportunityList, "Impact - Opportunity Plus")
                             oFormContainerOpportunityList.Controls.Add(UsrViewOpportunityList)
                             oFormContainerOpportunityList.Show()
                             MessageBox.Show("The opportunity list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerOpportunityList.Controls.Add(UsrViewOpportunityList)
                             oFormContainerOpportunityList.Show()
                         End If
                     End If
