@@ -488,6 +488,7 @@ Done:
 
         Dim CustomViewEventArgs As New CustomViewEventArgs(Nothing, sEntityName)
         CustomViewEventArgs.Cancel = Tabs.RaiseEventBeforeNew(CustomViewEventArgs)
+        If CustomViewEventArgs.Cancel Then Exit Sub
 
         Dim ucTab As New usrTabControlGeneric(Me.HostApplication, Me.HostFramework, ApplicationMode, EntityTabMode, sEntityName, sTabDisplayName, False)
         Dim t As New TabPage(sTabDisplayName)
