@@ -82,6 +82,18 @@ Partial Public Class ImpactforACT
                 ' With no tables loaded, the method returns before any group or menu item is
                 ' touched.
                 If odsSubEntities.Tables.Count = 0 Then Exit Sub
+                Dim vCommandBarControl As CommandBarButton
+                For Each vCommandBarControl In Me.HostApplication.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/view").SubItems
+
+                    ' This matches the "Toolkit <DisplayName> List" text that
+                    ' ImpactNavBarCreateGroup gives its menu items. Every such item is hidden
+                    ' before the views below are processed again, so only the items they add
+                    ' stay visible. Each sub item is cast to CommandBarButton; if one is not,
+                    ' the exception goes to the outer catch and nothing after this loop runs.
+                    If CType(vCommandBarControl, Act.UI.Core.CommandBarControl).Text.StartsWith("Toolkit") And CType(vCommandBarControl, Act.UI.Core.CommandBarControl).Text.EndsWith("List") Then
+                        CType(vCommandBarControl, Act.UI.Core.CommandBarControl).IsVisible = False
+                    End If
+                Next
                 'Histories
                 Try
                     ' Preference keys are prefixed with the current database name, so each
@@ -141,25 +153,13 @@ Partial Public Class ImpactforACT
                 ' are shown. For example, with views A shown, B hidden and C shown, the positions
                 ' are 12, 12 and 13, so a hidden view shares the slot of the shown view before it.
                 Dim NavBarPosition As Integer = 11
-                Dim vCommandBarControl As CommandBarButton
-                For Each vCommandBarControl In Me.HostApplication.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/view").SubItems
 
-                    ' This matches the "Toolkit <DisplayName> List" text that
-                    ' ImpactNavBarCreateGroup gives its menu items. Every such item is hidden
-                    ' before the views are processed again. Each sub item is cast to
-                    ' CommandBarButton; if one is not, the exception goes to the outer catch and
-                    ' nothing after this loop runs.
-                    If CType(vCommandBarControl, Act.UI.Core.CommandBarControl).Text.StartsWith("Toolkit") And CType(vCommandBarControl, Act.UI.Core.CommandBarControl).Text.EndsWith("List") Then
-                        CType(vCommandBarControl, Act.UI.Core.CommandBarControl).IsVisible = False
-                    End If
-                Next
-
+                If odsSubEntities.Tables.Contains("CustomViews") Then
                 For Each rowCustomView As DataRow In odsSubEntities.Tables("CustomViews").Rows
                     Try
                         If Preferences.GetValue(Preferences.CurrentDatabaseName & ".MasterSwitch." & "Gallanex.UI.iCustomView" & "_" & rowCustomView("Name")).ToString.ToUpper = "TRUE" Then
                             Dim makeNavBarVisible As String = Preferences.GetValue(Preferences.CurrentDatabaseName & ".NavBarSwitch." & GALLANEX_URN_VIEW & rowCustomView("Name")).ToString.ToUpper
                             If makeNavBarVisible = "TRUE" Or makeNavBarVisible = String.Empty Then
-                                MakeVisible = False
                                 NavBarPosition += 1
                                 ' An empty nav bar switch counts as visible, and is stored as
                                 ' "TRUE" so later reads give the same result.
@@ -171,6 +171,7 @@ Partial Public Class ImpactforACT
                             Else
                                 ImpactNavBarCreateGroup(GALLANEX_URN_VIEW & rowCustomView("Name"), rowCustomView("DisplayName"), NavBarPosition, MakeVisible, False)
                             End If
+                            MakeVisible = False
                         Else
                             ImpactNavBarRemoveGroup(GALLANEX_URN_VIEW & rowCustomView("Name"))
                         End If
@@ -178,6 +179,7 @@ Partial Public Class ImpactforACT
                         LogError.Write(ex, "CustomViewsViewsAdd1d")
                     End Try
                 Next
+                End If
 
                 ' Create View
                 If odsSubEntities.Tables.Contains("CustomViews") Then
@@ -186,8 +188,8 @@ Partial Public Class ImpactforACT
                             If Not ApplicationMode = GallanexEnumorators.ApplicationMode.SBA Then
                                 ' The "Start Here" entry is offered only when there are no custom
                                 ' views, and never in SBA mode. A HideWizardTab value of exactly
-                                ' "FALSE" removes the entry; any other value adds it.
-                                If Preferences.GetValue("HideWizardTab") = "FALSE" Then
+                                ' "TRUE" removes the entry; any other value adds it.
+                                If Preferences.GetValue("HideWizardTab") = "TRUE" Then
                                     If UltraExplorerBar IsNot Nothing Then
                                         If UltraExplorerBar.Groups.Exists(GALLANEX_URN_VIEW_NEW) Then
                                             UltraExplorerBar.Groups.RemoveAt(UltraExplorerBar.Groups.IndexOf(GALLANEX_URN_VIEW_NEW))
@@ -226,7 +228,7 @@ Partial Public Class ImpactforACT
                 Else
                     Try
                         If Not ApplicationMode = GallanexEnumorators.ApplicationMode.SBA Then
-                            If Preferences.GetValue("HideWizardTab") = "FALSE" Then
+                            If Preferences.GetValue("HideWizardTab") = "TRUE" Then
                                 If UltraExplorerBar.Groups.Exists(GALLANEX_URN_VIEW_NEW) Then
                                     UltraExplorerBar.Groups.RemoveAt(UltraExplorerBar.Groups.IndexOf(GALLANEX_URN_VIEW_NEW))
                                 End If
@@ -273,7 +275,7 @@ Partial Public Class ImpactforACT
                     newGroup.Key = ViewKey
                     newGroup.Text = DisplayName
                     Dim vImage As Bitmap = Nothing
-                    Select Case ViewKey.ToUpper
+                    Select Case ViewKey.Substring(ViewKey.LastIndexOf("/") + 1).ToUpper
                         Case "NOTES"
                             vImage = Images.GetEmbeddedIcon("Act.Shared.Images.note.ico").ToBitmap
                         Case "HISTORIES"
@@ -290,8 +292,10 @@ Partial Public Class ImpactforACT
                         ' default image is kept.
                         Dim customImage As String = Preferences.PreferenceFolderShared & DisplayName & ".jpg"
                         If System.IO.File.Exists(customImage) Then
-                            Using lxImage As New System.IO.FileStream(customImage, IO.FileMode.Open)
-                                vImage = Image.FromStream(lxImage)
+                            Using lxImage As New System.IO.FileStream(customImage, IO.FileMode.Open, IO.FileAccess.Read)
+                                Using lxSource As Image = Image.FromStream(lxImage)
+                                    vImage = New Bitmap(lxSource)
+                                End Using
                             End Using
                         End If
                     Catch ex As Exception
@@ -314,8 +318,10 @@ Partial Public Class ImpactforACT
                     Dim customImage As String = Preferences.PreferenceFolderShared & DisplayName & ".jpg"
                     If System.IO.File.Exists(customImage) Then
                         Dim vImage As Bitmap = Nothing
-                        Using lxImage As New System.IO.FileStream(customImage, IO.FileMode.Open)
-                            vImage = Image.FromStream(lxImage)
+                        Using lxImage As New System.IO.FileStream(customImage, IO.FileMode.Open, IO.FileAccess.Read)
+                            Using lxSource As Image = Image.FromStream(lxImage)
+                                vImage = New Bitmap(lxSource)
+                            End Using
                         End Using
                         UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.ActiveAppearance.Image = vImage
                         UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.HeaderAppearance.Image = vImage
