@@ -147,6 +147,11 @@ Public Class frmContainer
     End Sub
 
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        Dim closingArgs As FormClosingEventArgs = TryCast(e, FormClosingEventArgs)
+        If closingArgs IsNot Nothing AndAlso closingArgs.CloseReason <> CloseReason.UserClosing AndAlso closingArgs.CloseReason <> CloseReason.None Then
+            SaveSettings()
+            Exit Sub
+        End If
 
         If AskToClose = True Then
             If MessageBox.Show("Are you sure to close?" & vbCr & vbCr & "This window will reopen when you navigate back to the view.", "Close", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -154,7 +159,7 @@ Public Class frmContainer
             End If
 
         End If
-        ' The close is always cancelled; the form is only hidden when the user answers Yes.
+        ' A user close is always cancelled; the form is only hidden when the user answers Yes.
         e.Cancel = True
         ' Runs after every close attempt, including when the user answers No.
         SaveSettings()

@@ -129,6 +129,12 @@ Public Class frmContainer
         End Try
     End Sub
     Private Sub FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        Dim closingArgs As FormClosingEventArgs = TryCast(e, FormClosingEventArgs)
+        If closingArgs IsNot Nothing AndAlso closingArgs.CloseReason <> CloseReason.UserClosing AndAlso closingArgs.CloseReason <> CloseReason.None Then
+            Call SaveSettings()
+            Exit Sub
+        End If
+
         If AskToClose Then
             Select Case MessageBox.Show("Are you sure to close?" & Chr(13) & Chr(13) & "This window will reopen when you navigate back to the view.", "Close", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
@@ -136,7 +142,7 @@ Public Class frmContainer
             End Select
         End If
 
-        ' Closing is always cancelled, so the form is never disposed here. "Yes" only hides it,
+        ' A user close is always cancelled, so the form is not disposed here. "Yes" only hides it,
         ' and "No" or AskToClose = False leaves it shown. The position is saved in every case.
         e.Cancel = True
         Call SaveSettings()

@@ -149,6 +149,12 @@ Public Class frmContainer
     End Sub
 
     Private Sub FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        Dim closingArgs As FormClosingEventArgs = TryCast(e, FormClosingEventArgs)
+        If closingArgs IsNot Nothing AndAlso closingArgs.CloseReason <> CloseReason.UserClosing AndAlso closingArgs.CloseReason <> CloseReason.None Then
+            SaveSettings()
+            Exit Sub
+        End If
+
         ' When False, no prompt is shown and the window is not hidden.
         If AskToClose Then
             If MessageBox.Show("Are you sure to close?" & vbCr & vbCr & "This window will reopen when you navigate back to the view.", "Close", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -156,7 +162,7 @@ Public Class frmContainer
             End If
         End If
 
-        ' Closing is always cancelled, so the form and its view are never disposed here. A Yes
+        ' A user close is always cancelled, so the form and its view are not disposed here. A Yes
         ' answer only hides the window, and a No answer leaves it open. Settings are saved in
         ' every case.
         e.Cancel = True
