@@ -46,6 +46,7 @@ Partial Public Class frmEmailTemplates
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_SMALLICON As Integer = &H1
     Private Const SHGFI_LARGEICON As Integer = &H0
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Private nIndex As Integer = 0
     Declare Function ExtractIcon Lib "shell32.dll" Alias "ExtractIconA" (ByVal hInst As Int32, ByVal lpszExeFileName As String, ByVal nIconIndex As Int32) As Int32
 
@@ -89,10 +90,14 @@ Partial Public Class frmEmailTemplates
                     Try
 
                         Dim hIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(shinfo.hIcon)
-                        myIcon = hIcon
+                        myIcon = CType(hIcon.Clone(), System.Drawing.Icon)
                     Catch ex As Exception
                         Gallanex.Common.Utilities.LogError.Write(ex, "myIcon")
                     End Try
+                    If Not shinfo.hIcon.Equals(IntPtr.Zero) Then
+                        DestroyIcon(shinfo.hIcon)
+                        shinfo.hIcon = IntPtr.Zero
+                    End If
                 End If
 
                 bExit = True
@@ -115,8 +120,11 @@ Partial Public Class frmEmailTemplates
                 End If
 
                 If bExit = False Then
+                    Dim iImage As Integer = -1
                     If myIcon IsNot Nothing Then
                         ImageList1.Images.Add(myIcon)
+                        iImage = nIndex
+                        nIndex = nIndex + 1
                     End If
 
                     'Put result in the list
@@ -127,12 +135,11 @@ Partial Public Class frmEmailTemplates
                     sTemp(1) = dr("EmailTemplateLocation")
                     sTemp(2) = dr("EmailTemplateType")
 
-                    ' nIndex is the item's image index in ImageList1, and it counts only the rows
-                    ' that pass the filter above.
-                    tlp = New ListViewItem(sTemp, nIndex)
+                    ' iImage is the item's image index in ImageList1, or -1 when no icon was
+                    ' added; nIndex counts only the images added for rows that pass the filter.
+                    tlp = New ListViewItem(sTemp, iImage)
 
                     ListView1.Items.Add(tlp)
-                    nIndex = nIndex + 1
                 End If
 
             Next dr
