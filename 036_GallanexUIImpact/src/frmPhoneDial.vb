@@ -82,7 +82,11 @@ Public Class frmPhoneDial
             ' the host. The contact picker can replace it.
             cContactList = HostFramework.Contacts.GetContactAsContactList(HostApplication.ApplicationState.CurrentContact)
             txtAttachedTo.Text = AttachedToText(HostApplication.ApplicationState.CurrentContact)
+        Catch eX As Exception
+            Gallanex.Common.Utilities.LogError.Write(eX, "frmHistoryTimer_Load")
+        End Try
 
+        Try
             'ActivityTypes
             cboTypes.DataSource = HostFramework.Activities.GetActivityTypes(False)
             'HistoryTypes
@@ -132,6 +136,7 @@ Public Class frmPhoneDial
             SetTimerPreferences()
 
         Catch eX As Exception
+            Gallanex.Common.Utilities.LogError.Write(eX, "frmHistoryTimer_Load")
         End Try
 
         ursRTFEditor = New Gallanex.Common.Utilities.ursRTFEditor
@@ -238,8 +243,9 @@ Public Class frmPhoneDial
             ' without one.
             If IO.File.Exists(sAttachments) Then cAttachment = HostFramework.SupplementalFileManager.CreateAttachment(AttachmentMate.ContactHistory, sAttachments, sAttachmentName, False)
 
-            ' Start and end are both the moment of saving.
-            Dim newHist As History = HostFramework.Histories.CreateHistory(cContactList, Guid.Empty, CType(Me.cboResults.SelectedItem, HistoryType), False, DateTime.Now, DateTime.Now, sRegarding, sDetails, cAttachment)
+            ' Start is the chosen date and time; end adds the timed duration.
+            Dim dStart As DateTime = CDate(CalcboDate.Value).Date.Add(CDate(CalcboTime.Value).TimeOfDay)
+            Dim newHist As History = HostFramework.Histories.CreateHistory(cContactList, Guid.Empty, CType(Me.cboResults.SelectedItem, HistoryType), False, dStart, dStart.Add(TotalTimeSpan), sRegarding, sDetails, cAttachment)
             newHist.Update()
             Return True
 
@@ -318,12 +324,16 @@ Public Class frmPhoneDial
     Private Sub UiBtnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnSettings.Click
         Dim dlgNew As New frmHistoryTimerSettings(Me.HostApplication, Me.HostFramework, Me.Preferences)
         dlgNew.ShowDialog(Me.HostApplication)
+        dlgNew.Dispose()
         ' Reloaded so that changes take effect without reopening the dialog.
         SetTimerPreferences()
     End Sub
 
     Private Sub UibtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UibtnOK.Click
-        TotalTimeSpan = TotalTimeSpan.Add(DateTime.Now.Subtract(StartTime))
+        If Timer1.Enabled Then
+            TotalTimeSpan = TotalTimeSpan.Add(DateTime.Now.Subtract(StartTime))
+            StartTime = DateTime.Now
+        End If
         'Save after close form when ok button click
         If AddHistoryToContact() Then Me.Close()
     End Sub
@@ -374,6 +384,7 @@ Public Class frmPhoneDial
             If ctlContactPicket.ShowDialog() = DialogResult.OK Then
                 cContactList = ctlContactPicket.SelectedContacts
             End If
+            ctlContactPicket.Dispose()
 
             ' Only the first picked contact is shown, even when several are selected.
             txtAttachedTo.Text = AttachedToText(cContactList.Item(0))
