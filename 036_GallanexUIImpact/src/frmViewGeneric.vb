@@ -180,7 +180,7 @@ Public Class frmViewGeneric
 
     Public Sub RefreshList(ByVal forceRefresh As Boolean)
 
-        Me.usrViewGeneric.RefreshList(True)
+        Me.usrViewGeneric.RefreshList(forceRefresh)
     End Sub
 
 #End Region
