@@ -187,7 +187,7 @@ Partial Public Class usrNavigationGallanex
                         ' offset counts days from today, with FilterDateTo feeding Value1 and
                         ' FilterDateFrom feeding Value2. For example, FilterDateTo = -7 gives
                         ' Value1 = today minus 7 days.
-                        If cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0 Then
+                        If Not cRow("FilterDateFrom") Is DBNull.Value AndAlso Not cRow("FilterDateTo") Is DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0 Then
                             FormatCondition.Value1 = Now.Date.ToShortDateString
                             FormatCondition.Value2 = ""
                         Else
@@ -261,6 +261,8 @@ Partial Public Class usrNavigationGallanex
             If Not cRow("Value2") Is DBNull.Value Then
                 FilterCondition.Value2 = FormatCondition.Value2
             End If
+
+            Return FormatCondition
 
         Catch ex As System.Exception
             ' Out-of-range errors are ignored without logging, and all others are logged.
@@ -356,13 +358,12 @@ Partial Public Class usrNavigationGallanex
                 Try
                     oDSFilesACTLookups.ReadXml(f)
 
-                    For Each nrow As DataRow In oDSFilesACTLookups.Tables(0).Rows
+                    For i As Integer = oDSFilesACTLookups.Tables(0).Rows.Count - 1 To 0 Step -1
+                        Dim nrow As DataRow = oDSFilesACTLookups.Tables(0).Rows(i)
                         If nrow("KEY") Is DBNull.Value Then
                             nrow.Delete()
-                            ' Deleting a row changes the collection being enumerated, so the
-                            ' loop stops right after it. Each call removes at most the first
-                            ' row whose KEY is null.
-                            Exit For
+                            ' Rows are walked from the end, so deleting one leaves the rows
+                            ' still to visit in place. Every row whose KEY is null is removed.
                         End If
                     Next
 
@@ -451,13 +452,12 @@ Partial Public Class usrNavigationGallanex
             End If
         Next
         ' we have to delete any ops that can not be performed.
-        For Each myRow In oDSFilesCLPLookups.Tables("Rules").Rows
+        For i As Integer = oDSFilesCLPLookups.Tables("Rules").Rows.Count - 1 To 0 Step -1
+            myRow = oDSFilesCLPLookups.Tables("Rules").Rows(i)
             If Not File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + myRow("Key") + ".QRY") Then
-                ' Removing a row while enumerating the same collection breaks the enumeration,
-                ' so the method returns after the first removal. At most one rule without a
-                ' file is dropped per call.
+                ' Rows are walked from the end, so removing one leaves the rows still to
+                ' visit in place. Every rule without a file is dropped.
                 oDSFilesCLPLookups.Tables("Rules").Rows.Remove(myRow)
-                Exit Sub
             End If
         Next
 

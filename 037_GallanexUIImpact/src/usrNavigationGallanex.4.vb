@@ -135,7 +135,7 @@ Partial Public Class usrNavigationGallanex
                     Case "DATE"
                         ' Both offsets zero means "today only": Value1 is today's short date
                         ' string and Value2 is empty.
-                        If cRow("FilterDateFrom") = 0 And cRow("FilterDateTo") = 0 Then
+                        If Not cRow("FilterDateFrom") Is DBNull.Value AndAlso Not cRow("FilterDateTo") Is DBNull.Value AndAlso cRow("FilterDateFrom") = 0 AndAlso cRow("FilterDateTo") = 0 Then
                             m_GridExRowFormatCon.Value1 = Now.Date.ToShortDateString
                             m_GridExRowFormatCon.Value2 = ""
                         Else
@@ -288,14 +288,12 @@ Partial Public Class usrNavigationGallanex
                     ' ReadXml merges into the table, so the Clear above is what stops rules being
                     ' duplicated on each call.
                     oDSFilesACTLookups.ReadXml(sXMLFolderPath)
-                    For Each cEmpRow As DataRow In oDSFilesACTLookups.Tables(0).Rows
+                    For Each cEmpRow As DataRow In oDSFilesACTLookups.Tables(0).Select()
                         If cEmpRow("KEY") Is DBNull.Value Then
                             ' Rows just read are in the Added state, so Delete removes them from
-                            ' the collection being enumerated. The loop therefore stops after the
-                            ' first keyless row, and any further keyless rows stay.
+                            ' the table. Select() returns a copy of the rows, so every keyless
+                            ' row is removed.
                             cEmpRow.Delete()
-
-                            Exit For
                         End If
 
                     Next
@@ -346,7 +344,7 @@ Partial Public Class usrNavigationGallanex
     End Sub
     ''' <summary>
     ''' Loads the lookup rules, retags them, adds disabled rules for .QRY files that have none, and
-    ''' drops a rule whose query file no longer exists.
+    ''' drops every rule whose query file no longer exists.
     ''' </summary>
     Private Sub BindLookupsLanraTix()
 
@@ -384,12 +382,11 @@ Partial Public Class usrNavigationGallanex
         Next workfile
 
 
-        For Each cRow In oDSFilesCLPLookups.Tables("Rules").Rows
+        For Each cRow In oDSFilesCLPLookups.Tables("Rules").Select()
             If File.Exists(HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + cRow("Key") + ".QRY") = False Then
-                ' Removing a row changes the collection being enumerated, so only the first rule
-                ' with a missing file is dropped on each call.
+                ' Select() returns a copy of the rows, so every rule with a missing file is
+                ' dropped.
                 oDSFilesCLPLookups.Tables("Rules").Rows.Remove(cRow)
-                Exit For
             End If
 
         Next
