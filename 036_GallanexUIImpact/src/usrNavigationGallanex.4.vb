@@ -42,13 +42,12 @@ Partial Public Class usrNavigationGallanex
             Dim rulesFilePath As String = AppLookupFolder() + HostFramework.CurrentDatabase + "\ContactListRules.xml"
             If File.Exists(rulesFilePath) Then
                 oDSFilesLookupLists.ReadXml(rulesFilePath)
-                For Each drRow As DataRow In oDSFilesLookupLists.Tables(0).Rows
+                For i As Integer = oDSFilesLookupLists.Tables(0).Rows.Count - 1 To 0 Step -1
+                    Dim drRow As DataRow = oDSFilesLookupLists.Tables(0).Rows(i)
                     If drRow.Item("KEY") Is DBNull.Value Then
-                        ' Exit For is required because deleting a row inside this For Each would
-                        ' break the enumeration on its next step. As a result, at most one row
-                        ' without a key is removed per call.
+                        ' The rows are walked from the end, so deleting one does not disturb the
+                        ' rows still to be visited, and every row without a key is removed.
                         drRow.Delete()
-                        Exit For
                     End If
                 Next
             Else
@@ -81,19 +80,19 @@ Partial Public Class usrNavigationGallanex
                 End If
             Next
 
-            For Each drRow As DataRow In oDSFilesLookupLists.Tables("Rules").Rows
+            For i As Integer = oDSFilesLookupLists.Tables("Rules").Rows.Count - 1 To 0 Step -1
+                Dim drRow As DataRow = oDSFilesLookupLists.Tables("Rules").Rows(i)
                 'If the lookup is missing, delete it from the grid row
                 If File.Exists(filePath + "\" + drRow.Item("Key") + ".LST") = False Then
-                    ' Removing from Rows while enumerating it would throw on the next iteration,
-                    ' so the loop stops here. Only the first row whose list file has vanished is
-                    ' dropped per call.
+                    ' The rows are walked from the end, so removing one does not disturb the
+                    ' rows still to be visited, and every row whose list file has vanished is
+                    ' dropped.
                     oDSFilesLookupLists.Tables("Rules").Rows.Remove(drRow)
-                    Exit For
                 End If
             Next
 
         Catch ex As Exception
-
+            LogError.Write(ex, "BindLookupsLists")
         End Try
 
     End Sub
@@ -212,7 +211,7 @@ Partial Public Class usrNavigationGallanex
             oDSFilesCLPLookups.ReadXml(TableName)
 
         Catch ex As Exception
-
+            LogError.Write(ex, "LookupLoad")
         End Try
 
     End Sub
@@ -465,6 +464,8 @@ Partial Public Class usrNavigationGallanex
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetContactListFromCriteria:LoadLookupException")
+        Finally
+            If Not fs Is Nothing Then fs.Close()
         End Try
 
        ' The result is Nothing when the file cannot be loaded, when the criteria fail validation,

@@ -50,7 +50,7 @@ Partial Public Class usrNavigationGallanex
   ''' <summary>
   ''' Syncs the "Rules" table of oDSFilesLookupLists with the *.Lst files in this database's lookup
   ''' folder. A .Lst file without a row gets a new row, and a row whose .LST file is gone is
-  ''' removed. Any exception is swallowed, so the table may be left partly updated.
+  ''' removed. Any exception is logged, and the table may be left partly updated.
   ''' </summary>
   Private Sub BindLookupsLists()
 
@@ -67,10 +67,9 @@ Partial Public Class usrNavigationGallanex
       filename = filename + "\ContactListRules.xml"
       If File.Exists(filename) Then
         oDSFilesLookupLists.ReadXml(filename)
-        For Each dr As DataRow In oDSFilesLookupLists.Tables(0).Rows
+        For Each dr As DataRow In oDSFilesLookupLists.Tables(0).Select()
           If dr("KEY") Is DBNull.Value Then
             dr.Delete()
-            Exit For
           End If
         Next
       Else
@@ -114,6 +113,7 @@ Partial Public Class usrNavigationGallanex
         End If
       Next
     Catch ex As Exception
+      LogError.Write(ex, "BindLookupsLists")
     End Try
   End Sub
 
