@@ -29,11 +29,11 @@ Partial Public Class usrNavigationGallanex
             ' Sorted newest first, so the rows kept are the most recent lookups.
             Dim drs() As DataRow = oDSLookups.Tables(0).Select(Nothing, "LookupDate DESC")
             Dim i As Int32
-            ' The loop bounds are inclusive, so a setting of 20 copies up to 21 rows. When
-            ' there are fewer rows, indexing past the end throws, this inner Catch swallows
-            ' it, and the rows already copied are still written.
+            ' The loop copies at most the configured number of rows, and never more rows than
+            ' exist. If a copy fails, this inner Catch swallows it, and the rows already copied
+            ' are still written.
             Try ' just incase the LookupDate is corrupt
-                For i = 0 To Preferences.GetValue("StartupRememberLookupsCount")
+                For i = 0 To Math.Min(CInt(Preferences.GetValue("StartupRememberLookupsCount")), drs.Length) - 1
                     ds.Tables(0).ImportRow(drs(i))
                 Next
             Catch
@@ -356,7 +356,7 @@ Partial Public Class usrNavigationGallanex
                                 If drFound.Item("ContactID").ToString = GridEX_Favorites.GetRow(GridEX_Favorites.Row).DataRow("ContactID").ToString Then
                                     oDSFavorites.Tables(0).Rows.Remove(drFound)
                                     oDSFavorites.Tables(0).AcceptChanges()
-                                    If GridEX_Lookups.Row > oDSFavorites.Tables(0).Rows.Count Then GridEX_Lookups.Row = oDSFavorites.Tables(0).Rows.Count
+                                    If GridEX_Favorites.Row > oDSFavorites.Tables(0).Rows.Count - 1 Then GridEX_Favorites.Row = oDSFavorites.Tables(0).Rows.Count - 1
                                     GridEX_Favorites.Refetch()
                                     GridEX_Favorites.Refresh()
                                     Exit For
@@ -467,6 +467,7 @@ Partial Public Class usrNavigationGallanex
                     Case "UiTPFavorites"
                         frmColumns.ShowDialog(GridEX_Favorites)
                 End Select
+                frmColumns.Dispose()
             Case "mnuGrid_ColumnHeaders"
                 Select Case UiTab1.SelectedTab.Name
                     Case "UiTPLookups"
