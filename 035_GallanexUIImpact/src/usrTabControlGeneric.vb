@@ -98,10 +98,10 @@ Public Class usrTabControlGeneric
     End Sub
 
     ''' <summary>
-    ''' Needs the view to exist, i.e. the tab has been painted once. Before that this throws.
+    ''' Needs the view to exist, i.e. the tab has been painted once. Before that this does nothing.
     ''' </summary>
     Public Sub LoadPreferences()
-        usrViewGeneric.LoadPreferences()
+        If Not usrViewGeneric Is Nothing Then usrViewGeneric.LoadPreferences()
     End Sub
 
     Private Sub HostApplicationBeforeLogoff()
@@ -118,7 +118,7 @@ Public Class usrTabControlGeneric
     ''' The same precondition applies: the view exists only after the first paint.
     ''' </summary>
     Public Sub DisposeView()
-        usrViewGeneric.Dispose()
+        If Not usrViewGeneric Is Nothing Then usrViewGeneric.Dispose()
     End Sub
 
     Private Sub AddUsrViewSubEntity(ByVal sender As Object, ByVal e As PaintEventArgs)

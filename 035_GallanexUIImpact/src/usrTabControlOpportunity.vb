@@ -57,11 +57,11 @@ Public Class usrTabControlOpportunity
 #Region "Methods"
 
     ''' <summary>
-    ''' Callable only after the first paint has built the view. Before that, UsrViewOpportunityList
+    ''' Acts only after the first paint has built the view. Before that, UsrViewOpportunityList
     ''' is Nothing.
     ''' </summary>
     Public Sub LoadPreferences()
-        UsrViewOpportunityList.LoadPreferences()
+        If UsrViewOpportunityList IsNot Nothing Then UsrViewOpportunityList.LoadPreferences()
     End Sub
 
     Public Sub DisposeView()

@@ -51,15 +51,15 @@ Public Class usrTabControlTaskList
 #Region "Public Methods"
 
     ''' <summary>
-    ''' Callable only after the first paint has built the view. Before that, UsrViewTaskList is
+    ''' Acts only after the first paint has built the view. Before that, UsrViewTaskList is
     ''' Nothing.
     ''' </summary>
     Public Sub LoadPreferences()
-        UsrViewTaskList.LoadPreferences()
+        If UsrViewTaskList IsNot Nothing Then UsrViewTaskList.LoadPreferences()
     End Sub
 
     Public Sub DisposeView()
-        UsrViewTaskList.Dispose()
+        If UsrViewTaskList IsNot Nothing Then UsrViewTaskList.Dispose()
     End Sub
 
 #End Region

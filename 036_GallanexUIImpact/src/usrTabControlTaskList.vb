@@ -95,15 +95,18 @@ Public Class usrTabControlTaskList
     ''' Called from the configurator once it has updated the preferences
     ''' </summary>
     Public Sub LoadPreferences()
-        ' UsrViewTaskList is Nothing until the first paint, so calling this earlier throws a
-        ' NullReferenceException.
-        Me.UsrViewTaskList.LoadPreferences()
+        ' UsrViewTaskList is Nothing until the first paint, so calling this earlier does nothing.
+        If Me.UsrViewTaskList IsNot Nothing Then
+            Me.UsrViewTaskList.LoadPreferences()
+        End If
     End Sub
 
 
     Public Sub DisposeView()
-        ' Like LoadPreferences, this throws if the control has never been painted.
-        UsrViewTaskList.Dispose()
+        ' Like LoadPreferences, this does nothing if the control has never been painted.
+        If UsrViewTaskList IsNot Nothing Then
+            UsrViewTaskList.Dispose()
+        End If
     End Sub
 
 

@@ -92,14 +92,13 @@ Public Class usrTabControlGeneric
     End Sub
 
     Public Sub LoadPreferences()
-        ' usrViewGeneric is Nothing until the first Paint, so calling this earlier throws
-        ' NullReferenceException.
-        usrViewGeneric.LoadPreferences()
+        ' usrViewGeneric is Nothing until the first Paint, so calling this earlier does nothing.
+        If usrViewGeneric IsNot Nothing Then usrViewGeneric.LoadPreferences()
     End Sub
 
     Public Sub DisposeView()
-        ' Same rule as LoadPreferences: it fails before the view has been built.
-        usrViewGeneric.Dispose()
+        ' Same rule as LoadPreferences: it does nothing before the view has been built.
+        If usrViewGeneric IsNot Nothing Then usrViewGeneric.Dispose()
     End Sub
 
     Private Sub AddUsrViewSubEntity(ByVal sender As Object, ByVal e As PaintEventArgs)

@@ -127,9 +127,9 @@ Public Class usrTabControlOpportunity
     End Sub
 
     Public Sub LoadPreferences()
-        ' UsrViewOpportunityList is Nothing until the first paint, so calling this earlier throws
-        ' a NullReferenceException.
-        UsrViewOpportunityList.LoadPreferences()
+        ' UsrViewOpportunityList is Nothing until the first paint, so calling this earlier does
+        ' nothing.
+        If UsrViewOpportunityList IsNot Nothing Then UsrViewOpportunityList.LoadPreferences()
     End Sub
 
     Public Sub DisposeView()

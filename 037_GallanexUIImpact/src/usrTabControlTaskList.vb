@@ -66,13 +66,14 @@ Public Class usrTabControlTaskList
     End Sub
 #Region "Overidden Methods"
     ''' <summary>
-    ''' Needs the view from the first paint. Before that, UsrViewTaskList is Nothing.
+    ''' Needs the view from the first paint. Before that, UsrViewTaskList is Nothing and this
+    ''' does nothing.
     ''' </summary>
     Public Sub LoadPreferences()
-        Me.UsrViewTaskList.LoadPreferences()
+        If Me.UsrViewTaskList IsNot Nothing Then Me.UsrViewTaskList.LoadPreferences()
     End Sub
     Public Sub DisposeView()
-        Me.UsrViewTaskList.Dispose()
+        If Me.UsrViewTaskList IsNot Nothing Then Me.UsrViewTaskList.Dispose()
     End Sub
 #End Region
     Private Sub AddUsrViewSubEntity()
