@@ -532,6 +532,7 @@ Partial Public Class ImpactforACT
                         If Not HostApplication.ApplicationState.CurrentContact Is Nothing Then
                             UIMathEventLoadedContacts = True
                             AddHandler HostApplication.CurrentContactChanged, AddressOf Math_CurrentContactChanged
+                            Math_CurrentContactChanged(Me, EventArgs.Empty)
 
                             Math_Colorize()
 
@@ -546,6 +547,7 @@ Partial Public Class ImpactforACT
                         If Not HostApplication.ApplicationState.CurrentCompany Is Nothing Then
                             UIMathEventLoadedCompanies = True
                             AddHandler HostApplication.CurrentCompanyChanged, AddressOf Math_CurrentCompanyChanged
+                            Math_CurrentCompanyChanged(Me, EventArgs.Empty)
 
                             Math_Colorize()
 
@@ -560,6 +562,7 @@ Partial Public Class ImpactforACT
                         If Not HostApplication.ApplicationState.CurrentGroup Is Nothing Then
                             UIMathEventLoadedGroups = True
                             AddHandler HostApplication.CurrentGroupChanged, AddressOf Math_CurrentGroupChanged
+                            Math_CurrentGroupChanged(Me, EventArgs.Empty)
 
                             Math_Colorize()
 
@@ -575,6 +578,7 @@ Partial Public Class ImpactforACT
                         If Not HostApplication.ApplicationState.CurrentOpportunity Is Nothing Then
                             UIMathEventLoadedOpportunities = True
                             AddHandler HostApplication.CurrentOpportunityChanged, AddressOf Math_CurrentOpportunityChanged
+                            Math_CurrentOpportunityChanged(Me, EventArgs.Empty)
 
                             Math_Colorize()
 

@@ -390,6 +390,7 @@ Partial Public Class ImpactforACT
                         If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
                             UIMathEventLoadedContacts = True
                             AddHandler HostApplication.CurrentContactChanged, AddressOf Math_CurrentContactChanged
+                            Math_CurrentContactChanged(Me, EventArgs.Empty)
                             ' Only contacts are colorized straight away; other types wait for
                             ' their changed event.
                             Math_Colorize()

@@ -54,6 +54,7 @@ Partial Public Class ImpactforACT
                         If Me.HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
                             Me.UIMathEventLoadedContacts = True
                             AddHandler Me.HostApplication.CurrentContactChanged, AddressOf Math_CurrentContactChanged
+                            Math_CurrentContactChanged(Me, EventArgs.Empty)
                             Math_Colorize()
                         End If
                     End If
@@ -166,6 +167,7 @@ Partial Public Class ImpactforACT
         If args.Cancel = True Then Exit Sub
 
         Try
+            Dim OriginalNewValue As Object = NewValue
             Dim FieldBeingChangedDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(FieldName, HostFramework)
             Dim FieldBeingChangedColumnName As String
             Dim FieldBeingChangedAlias As String
@@ -208,7 +210,7 @@ Partial Public Class ImpactforACT
 
                     OverRideFieldString = CurrentDR.Item("OverRideField").ToString
                     OverRideFieldName = String.Empty
-                    If Not OverRideFieldString Is Nothing Then
+                    If Not String.IsNullOrEmpty(OverRideFieldString) Then
                         ' Extracts the text between the first "[" and the first "]". A value with
                         ' no brackets makes Substring throw, and the outer Catch then logs it and
                         ' skips every remaining formula.
@@ -258,8 +260,9 @@ Partial Public Class ImpactforACT
                                     CurrentFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(FieldName, HostFramework)
 
                                     If Not CurrentFieldDescriptor Is Nothing Then
+                                        NewValue = OriginalNewValue
                                         If Not CurrentFieldDescriptor.GetValue(HostApplication.ApplicationState.CurrentContact) Is Nothing Then
-                                            ' NewValue is reformatted once per contact token. Its
+                                            ' NewValue is reformatted from the original value once per contact token. Its
                                             ' final form follows the type of the last contact
                                             ' field in the formula.
                                             Dim HasValueType As Boolean = (CurrentFieldDescriptor.ACTFieldType = 8) Or (CurrentFieldDescriptor.ACTFieldType = 9) Or (CurrentFieldDescriptor.ACTFieldType = 7)
@@ -418,14 +421,14 @@ Partial Public Class ImpactforACT
                     ' and 1 marks a field used by a formula.
                     Dim BackColorStatus As Integer = Gallanex.Common.Classes.Math.GetContactFieldCalculationType(HostApplication, HostFramework, oDSMathFunctions, FieldName)
 
+                    Select Case BackColorStatus
+                        Case -1
+                        Case 0
+                            ctrl.BackColor = ImpactforACT.Preferences.FormulaResultsActiveBackground
+                        Case 1
+                            ctrl.BackColor = ImpactforACT.Preferences.FormulaFieldActiveBackground
+                    End Select
                     For Each childctrl As Control In ctrl.Controls
-                        Select Case BackColorStatus
-                            Case -1
-                            Case 0
-                                ctrl.BackColor = ImpactforACT.Preferences.FormulaResultsActiveBackground
-                            Case 1
-                                ctrl.BackColor = ImpactforACT.Preferences.FormulaFieldActiveBackground
-                        End Select
                         If ctrl.HasChildren = True Then Math_AddBackgroundColor(ctrl, FieldName)
                     Next
                 End If
