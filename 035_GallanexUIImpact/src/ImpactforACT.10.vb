@@ -63,7 +63,8 @@ Partial Public Class ImpactforACT
 
     ''' <summary>
     ''' Shows the open form for an entity name, compared case-insensitively, or creates one.
-    ''' Returns its usrViewGeneric, or Nothing for the new-view URN or after a logged error.
+    ''' Returns its usrViewGeneric, or Nothing for the new-view URN, when a BeforeNew handler
+    ''' cancels, or after a logged error.
     ''' </summary>
     Friend Function ShowViewCustom(ByVal ViewURN As String, ByVal sEntityName As String) As Gallanex.Common.Views.usrViewGeneric
 
@@ -156,9 +157,10 @@ Partial Public Class ImpactforACT
                 ' default; the same applies after the refreshes below.
                 Cursor.Current = Cursors.WaitCursor
                 Dim e As New Classes.CustomViewEventArgs(ViewURN, sEntityName)
-                ' BeforeNew handlers can cancel. When cancelled no form is created, and the
-                ' ViewChanged event and return below use whatever view was current before.
+                ' BeforeNew handlers can cancel. When cancelled no form is created and
+                ' Nothing is returned.
                 e.Cancel = Gallanex.Common.Toolkit.Views.RaiseEventBeforeNew(e)
+                If e.Cancel Then Return Nothing
 
                 If e.Cancel = False Then
 
@@ -172,7 +174,7 @@ Partial Public Class ImpactforACT
                         Dim strImageFilePath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & sEntityName & ".jpg"
                         If IO.File.Exists(strImageFilePath) Then
                             'Workaround for GDI+ created as exeptions '.FromFile Build a GDI+ Exception
-                            Using fs As New IO.FileStream(strImageFilePath, IO.FileMode.Open)
+                            Using fs As New IO.FileStream(strImageFilePath, IO.FileMode.Open, IO.FileAccess.Read)
                                 Using img As Image = Image.FromStream(fs)
                                     bmp = New Bitmap(img)
                                 End Using

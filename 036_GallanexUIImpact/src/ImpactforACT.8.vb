@@ -221,9 +221,8 @@ Partial Public Class ImpactforACT
             Dim CustomViewEventArgs As New CustomViewEventArgs(ViewURN, sEntityName)
 
             CustomViewEventArgs.Cancel = Toolkit.Views.RaiseEventBeforeNew(CustomViewEventArgs)
-            ' When a handler cancels, Done still raises ViewChanged for whatever view
-            ' CurrentfrmViewGeneric already holds.
-            If CustomViewEventArgs.Cancel Then GoTo Done
+            ' When a handler cancels, no view is created and Nothing is returned.
+            If CustomViewEventArgs.Cancel Then Return Nothing
 
             Dim bmpMyViewIcon As System.Drawing.Bitmap = Nothing
 
@@ -233,7 +232,7 @@ Partial Public Class ImpactforACT
                 'Use the image saved for this Library, if there is one
                 Dim nFileName As String = Preferences.PreferenceFolderShared & sEntityName & ".jpg"
                 If IO.File.Exists(nFileName) Then
-                    Using fs As New FileStream(nFileName, FileMode.Open)
+                    Using fs As New FileStream(nFileName, FileMode.Open, FileAccess.Read)
                         Using imgFile As Image = Image.FromStream(fs)
                             ' The image is copied into a new Bitmap because an Image from a stream
                             ' needs that stream open for its lifetime; the copy lets both Using

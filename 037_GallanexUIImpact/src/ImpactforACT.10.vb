@@ -158,6 +158,7 @@ Partial Public Class ImpactforACT
                 ' A BeforeNew handler can cancel, and then no form is created or added to
                 ' CustomViewArray.
                 c.Cancel = Gallanex.Common.Toolkit.Views.RaiseEventBeforeNew(c)
+                If c.Cancel Then Return Nothing
                 If Not c.Cancel Then
                     Dim bmpView As Bitmap = Nothing
                     ' The embedded bitmap is the default icon. An "<entity>.jpg" in the shared
@@ -167,8 +168,10 @@ Partial Public Class ImpactforACT
                     Try
                         Dim strImage As String = Preferences.PreferenceFolderShared & sEntityName & ".jpg"
                         If IO.File.Exists(strImage) Then
-                            Using imagefile As New FileStream(strImage, FileMode.Open)
-                                bmpView = CType(Image.FromStream(imagefile), Bitmap)
+                            Using imagefile As New FileStream(strImage, FileMode.Open, FileAccess.Read)
+                                Using img As Image = Image.FromStream(imagefile)
+                                    bmpView = New Bitmap(img)
+                                End Using
                             End Using
                         End If
                     Catch ex As Exception
