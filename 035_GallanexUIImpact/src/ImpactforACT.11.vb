@@ -32,6 +32,7 @@ Partial Public Class ImpactforACT
                     If Not Tabs.TabPages(TabName & "_GallanexCustomTab") Is Nothing Then
                         Dim A As System.Windows.Forms.TabPage = Tabs.TabPages(TabName & "_GallanexCustomTab")
                         Tabs.TabPages.RemoveByKey(TabName & "_GallanexCustomTab")
+                        A.Dispose()
                         Tabs.Invalidate()
                     End If
 
@@ -40,7 +41,7 @@ Partial Public Class ImpactforACT
                     ' single control is a usrTabControlGeneric. The page itself stays. A tab
                     ' holding any other or additional controls is left alone.
                     If Not Tabs.TabPages(TabName) Is Nothing AndAlso Tabs.TabPages(TabName).Controls.Count = 1 AndAlso TypeOf Tabs.TabPages(TabName).Controls(0) Is usrTabControlGeneric Then
-                        Tabs.TabPages(TabName).Controls.Clear()
+                        Tabs.TabPages(TabName).Controls(0).Dispose()
                         Tabs.Invalidate()
                     End If
                 End If
@@ -51,7 +52,9 @@ Partial Public Class ImpactforACT
                 Dim Tabs As System.Windows.Forms.TabControl = ACTAPPFunctions.FindControl("Tabs", CompanyDetailsView)
                 If Not Tabs Is Nothing Then
                     If Not Tabs.TabPages(TabName & "_GallanexCustomTab") Is Nothing Then
+                        Dim A As System.Windows.Forms.TabPage = Tabs.TabPages(TabName & "_GallanexCustomTab")
                         Tabs.TabPages.RemoveByKey(TabName & "_GallanexCustomTab")
+                        A.Dispose()
                         Tabs.Invalidate()
                     End If
                 End If
@@ -62,7 +65,9 @@ Partial Public Class ImpactforACT
                 Dim Tabs As System.Windows.Forms.TabControl = ACTAPPFunctions.FindControl("Tabs", GroupDetailsView)
                 If Not Tabs Is Nothing Then
                     If Not Tabs.TabPages(TabName & "_GallanexCustomTab") Is Nothing Then
+                        Dim A As System.Windows.Forms.TabPage = Tabs.TabPages(TabName & "_GallanexCustomTab")
                         Tabs.TabPages.RemoveByKey(TabName & "_GallanexCustomTab")
+                        A.Dispose()
                         Tabs.Invalidate()
                     End If
                 End If
@@ -73,7 +78,9 @@ Partial Public Class ImpactforACT
                 Dim Tabs As System.Windows.Forms.TabControl = ACTAPPFunctions.FindControl("Tabs", OppotunityDetailsView)
                 If Not Tabs Is Nothing Then
                     If Not Tabs.TabPages(TabName & "_GallanexCustomTab") Is Nothing Then
+                        Dim A As System.Windows.Forms.TabPage = Tabs.TabPages(TabName & "_GallanexCustomTab")
                         Tabs.TabPages.RemoveByKey(TabName & "_GallanexCustomTab")
+                        A.Dispose()
                         Tabs.Invalidate()
                     End If
                 End If

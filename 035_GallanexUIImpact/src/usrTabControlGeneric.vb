@@ -105,8 +105,9 @@ Public Class usrTabControlGeneric
     End Sub
 
     Private Sub HostApplicationBeforeLogoff()
-        ' The guard covers a tab that was never painted and so has no view.
-        If Not usrViewGeneric Is Nothing Then
+        ' The guard covers a tab that was never painted and so has no view, and one whose page
+        ' was removed and disposed.
+        If Not usrViewGeneric Is Nothing AndAlso Not usrViewGeneric.IsDisposed Then
             usrViewGeneric.HostApplicationBeforeLogoff()
             usrViewGeneric.RemoveAllHandlers()
             usrViewGeneric.Dispose()

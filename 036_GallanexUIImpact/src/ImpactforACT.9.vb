@@ -30,7 +30,9 @@ Partial Public Class ImpactforACT
                     Dim Tabs As TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", Control)
                     If Tabs IsNot Nothing Then
                         If Tabs.TabPages(TabName & "_GallanexCustomTab") IsNot Nothing Then
+                            Dim oldPage As TabPage = Tabs.TabPages(TabName & "_GallanexCustomTab")
                             Tabs.TabPages.RemoveByKey(TabName & "_GallanexCustomTab")
+                            oldPage.Dispose()
                             Tabs.Invalidate()
                         End If
                     End If

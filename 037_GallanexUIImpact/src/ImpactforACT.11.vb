@@ -106,6 +106,7 @@ Partial Public Class ImpactforACT
 
                 Dim eventargs As CustomViewEventArgs = New CustomViewEventArgs(Nothing, sEntityName)
                 eventargs.Cancel = Gallanex.Common.Toolkit.Tabs.RaiseEventBeforeNew(eventargs)
+                If eventargs.Cancel Then Exit Sub
 
                 Dim hostcontrol As New usrTabControlGeneric(Me.HostApplication, Me.HostFramework, Me.ApplicationMode, EntityTabMode, sEntityName, sTabDisplayName, False)
                 Dim HostTabPage As New TabPage(sTabDisplayName)
@@ -153,7 +154,9 @@ Partial Public Class ImpactforACT
                 Dim cTabControl As System.Windows.Forms.TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", objContactView)
                 If Not cTabControl Is Nothing Then
                     If Not cTabControl.TabPages(TabName + "_GallanexCustomTab") Is Nothing Then
+                        Dim oldPage As TabPage = cTabControl.TabPages(TabName + "_GallanexCustomTab")
                         cTabControl.TabPages.RemoveByKey(TabName + "_GallanexCustomTab")
+                        oldPage.Dispose()
                         ' Repaints the tab strip so it no longer shows the removed page.
                         cTabControl.Invalidate()
                     End If
@@ -165,7 +168,9 @@ Partial Public Class ImpactforACT
                 Dim cTabControl As System.Windows.Forms.TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", objGroupView)
                 If Not cTabControl Is Nothing Then
                     If Not cTabControl.TabPages(TabName + "_GallanexCustomTab") Is Nothing Then
+                        Dim oldPage As TabPage = cTabControl.TabPages(TabName + "_GallanexCustomTab")
                         cTabControl.TabPages.RemoveByKey(TabName + "_GallanexCustomTab")
+                        oldPage.Dispose()
                         cTabControl.Invalidate()
                     End If
                 End If
@@ -176,7 +181,9 @@ Partial Public Class ImpactforACT
                 Dim cTabControl As System.Windows.Forms.TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", objCompanyView)
                 If Not cTabControl Is Nothing Then
                     If Not cTabControl.TabPages(TabName + "_GallanexCustomTab") Is Nothing Then
+                        Dim oldPage As TabPage = cTabControl.TabPages(TabName + "_GallanexCustomTab")
                         cTabControl.TabPages.RemoveByKey(TabName + "_GallanexCustomTab")
+                        oldPage.Dispose()
                         cTabControl.Invalidate()
                     End If
                 End If
@@ -187,7 +194,9 @@ Partial Public Class ImpactforACT
                 Dim cTabControl As System.Windows.Forms.TabControl = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Tabs", objOpportunityView)
                 If Not cTabControl Is Nothing Then
                     If Not cTabControl.TabPages(TabName + "_GallanexCustomTab") Is Nothing Then
+                        Dim oldPage As TabPage = cTabControl.TabPages(TabName + "_GallanexCustomTab")
                         cTabControl.TabPages.RemoveByKey(TabName + "_GallanexCustomTab")
+                        oldPage.Dispose()
                         cTabControl.Invalidate()
 
                     End If
