@@ -64,6 +64,23 @@ Partial Public Class ImpactforACT
                     ' With no tables loaded there is nothing to sync, and no group or menu item is
                     ' touched.
                     If Me.odsSubEntities.Tables.Count = 0 Then Exit Sub
+                    ' Main Group View Toolkit Views
+                    ' Remove Act 7.0 menu items this 'should' remove the items to replace them
+                    ' with our own
+                    Dim AppSubItemsToolkit As CommandBarControl() = Me.HostApplication.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/view").SubItems
+                    Dim iAppSubItemCountToolkit As Integer
+                    For iAppSubItemCountToolkit = 0 To AppSubItemsToolkit.Length - 1
+                        ' A sub item that is not a CommandBarButton throws here. The outer handler
+                        ' then logs it, and every step after this one is skipped.
+                        Dim CustomIcon As CommandBarButton = CType(AppSubItemsToolkit(iAppSubItemCountToolkit), CommandBarButton)
+                        ' This pattern matches the captions built in ImpactNavBarCreateGroup
+                        ' ("Toolkit " & DisplayName & " List"). Those menu entries are hidden here
+                        ' before the groups below add them again.
+                        If CustomIcon.Text.StartsWith("Toolkit") And CustomIcon.Text.EndsWith("List") Then
+                            CustomIcon.IsVisible = False
+                        End If
+                    Next
+
                     Dim bControlPanel As Boolean = False
                     If bControlPanel = True Then
                         Me.ImpactNavBarRemoveGroup(GALLANEX_URN_VIEW & "Histories")
@@ -129,24 +146,8 @@ Partial Public Class ImpactforACT
                     ' shown get positions 12, 12 and 13.
                     Dim subPosition As Integer = 11
 
-                    ' Main Group View Toolkit Views
-                    ' Remove Act 7.0 menu items this 'should' remove the items to replace them
-                    ' with our own
-                    Dim AppSubItemsToolkit As CommandBarControl() = Me.HostApplication.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/view").SubItems
-                    Dim iAppSubItemCountToolkit As Integer
-                    For iAppSubItemCountToolkit = 0 To AppSubItemsToolkit.Length - 1
-                        ' A sub item that is not a CommandBarButton throws here. The outer handler
-                        ' then logs it, and every step after this one is skipped.
-                        Dim CustomIcon As CommandBarButton = CType(AppSubItemsToolkit(iAppSubItemCountToolkit), CommandBarButton)
-                        ' This pattern matches the captions built in ImpactNavBarCreateGroup
-                        ' ("Toolkit " & DisplayName & " List"). Those menu entries are hidden here
-                        ' before the loop below adds them again.
-                        If CustomIcon.Text.StartsWith("Toolkit") And CustomIcon.Text.EndsWith("List") Then
-                            CustomIcon.IsVisible = False
-                        End If
-                    Next
-
                     ' Loop to check each custom view
+                    If Me.odsSubEntities.Tables.Contains("CustomViews") Then
                     For Each drCustomView As DataRow In Me.odsSubEntities.Tables("CustomViews").Rows
                         ' Each row has its own handler, so a failing row is logged and the
                         ' remaining views are still processed.
@@ -165,10 +166,6 @@ Partial Public Class ImpactforACT
                                 ' view counts as shown. The empty value is then replaced with
                                 ' "TRUE" so later runs read an explicit setting.
                                 If NavBarSwitch = "TRUE" Or NavBarSwitch = String.Empty Then
-                                    ' This flag is passed as the separator argument, not as
-                                    ' visibility. It stays True only for hidden views listed
-                                    ' before the first shown one, and is False from then on.
-                                    Visible = False
                                     subPosition += 1
                                     If NavBarSwitch = String.Empty Then
                                         Preferences.SetValue(Preferences.CurrentDatabaseName & ".NavBarSwitch." & GALLANEX_URN_VIEW & drCustomView.Item("Name"), "TRUE")
@@ -177,6 +174,9 @@ Partial Public Class ImpactforACT
                                 Else
                                     Me.ImpactNavBarCreateGroup(GALLANEX_URN_VIEW & drCustomView.Item("Name"), CType(drCustomView.Item("DisplayName"), String), subPosition, Visible, False)
                                 End If
+                                ' This flag is passed as the separator argument, not as
+                                ' visibility, so only the first view listed gets the separator.
+                                Visible = False
                             Else
                                 Me.ImpactNavBarRemoveGroup(GALLANEX_URN_VIEW & drCustomView.Item("Name"))
                             End If
@@ -184,6 +184,7 @@ Partial Public Class ImpactforACT
                             LogError.Write(ex, "CustomViewsViewsAdd1d")
                         End Try
                     Next
+                    End If
 
                     If Me.odsSubEntities.Tables.Contains("CustomViews") Then
                         ' The start group appears only when the CustomViews table exists and is
@@ -195,10 +196,10 @@ Partial Public Class ImpactforACT
                                     ' removed.
                                     Case GallanexEnumorators.ApplicationMode.TESTEngine
                                     Case Else
-                                        ' Only the exact value "FALSE" removes the start group;
+                                        ' Only the exact value "TRUE" removes the start group;
                                         ' any other value adds it. The comparison is
                                         ' case-sensitive.
-                                        If Preferences.GetValue("HideWizardTab") = "FALSE" Then
+                                        If Preferences.GetValue("HideWizardTab") = "TRUE" Then
 
                                             If Not Me.UltraExplorerBar Is Nothing Then
                                                 If Me.UltraExplorerBar.Groups.Exists(ImpactforACT.GALLANEX_URN_VIEW_NEW) = True Then
@@ -242,7 +243,7 @@ Partial Public Class ImpactforACT
                                 Case GallanexEnumorators.ApplicationMode.TESTEngine
                                 Case Else
 
-                                    If Preferences.GetValue("HideWizardTab") = "FALSE" Then
+                                    If Preferences.GetValue("HideWizardTab") = "TRUE" Then
                                         If Me.UltraExplorerBar.Groups.Exists(ImpactforACT.GALLANEX_URN_VIEW_NEW) = True Then
                                             Me.UltraExplorerBar.Groups.RemoveAt(Me.UltraExplorerBar.Groups.IndexOf(ImpactforACT.GALLANEX_URN_VIEW_NEW))
                                         End If
@@ -321,8 +322,10 @@ Partial Public Class ImpactforACT
                         If System.IO.File.Exists(navBarFileName) Then
                             Const asList As Boolean = True
                             If asList Then
-                                Using fs As New IO.FileStream(navBarFileName, IO.FileMode.Open)
-                                    navBarBitmap = CType(Bitmap.FromStream(fs), Bitmap)
+                                Using fs As New IO.FileStream(navBarFileName, IO.FileMode.Open, IO.FileAccess.Read)
+                                    Using img As Image = Image.FromStream(fs)
+                                        navBarBitmap = New Bitmap(img)
+                                    End Using
                                 End Using
                             Else
                                 navBarBitmap = Images.CreateThumbNail(New Bitmap(navBarFileName), 32)
@@ -351,8 +354,10 @@ Partial Public Class ImpactforACT
                     Dim navBarFileName As String = Preferences.PreferenceFolderShared + DisplayName + ".jpg"
                     If System.IO.File.Exists(navBarFileName) Then
                         Dim navBarBitmap As Bitmap = Nothing
-                        Using fs As New IO.FileStream(navBarFileName, IO.FileMode.Open)
-                            navBarBitmap = CType(Bitmap.FromStream(fs), Bitmap)
+                        Using fs As New IO.FileStream(navBarFileName, IO.FileMode.Open, IO.FileAccess.Read)
+                            Using img As Image = Image.FromStream(fs)
+                                navBarBitmap = New Bitmap(img)
+                            End Using
                         End Using
                         Me.UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.ActiveAppearance.Image = navBarBitmap
                         Me.UltraExplorerBar.Groups(ViewKey).Settings.AppearancesSmall.HeaderAppearance.Image = navBarBitmap
