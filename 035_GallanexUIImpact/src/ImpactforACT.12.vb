@@ -356,14 +356,15 @@ Partial Public Class ImpactforACT
                                             oWorldApp.Documents.Open(sHistoryFileName)
 
                                             ' The path is switched to the temp RTF before SaveAs
-                                            ' runs, so the PDF step below reads from the temp
-                                            ' folder even when SaveAs fails.
+                                            ' runs; the PDF step below reads from the temp folder.
                                             sHistoryFileName = System.IO.Path.GetTempPath & Gallanex.Common.Utilities.Computer.JustFileNameNoExt(sHistoryFileName) & ".RTF"
                                             oWorldApp.ActiveDocument.SaveAs(sHistoryFileName, 6) 'wdFormatRTF = 6
 
                                         Catch ex As Exception
                                             'Need to prevent code from aborting
                                             LogError.Write(ex, "CreateObject=Word.Application")
+                                            Cursor.Current = oCursor
+                                            Exit Sub
 
                                         Finally
                                             ' This Finally runs whether Open and SaveAs succeed or

@@ -319,6 +319,8 @@ Partial Public Class ImpactforACT
                                             WrdApp.ActiveDocument.SaveAs(FileName:=sourceFileName, FileFormat:=6, LockComments:=False, Password:="", AddToRecentFiles:=True, WritePassword:="", ReadOnlyRecommended:=False, EmbedTrueTypeFonts:=False, SaveNativePictureFormat:=False, SaveFormsData:=False, SaveAsAOCELetter:=False)
                                         Catch ex As Exception
                                             LogError.Write(ex, "CreateObject=Word.Application")
+                                            Cursor.Current = SavedCursor
+                                            Exit Sub
                                         Finally
                                             Try
                                                 ' Close is guarded because ActiveDocument throws

@@ -289,6 +289,7 @@ exitsub:
                         End If
 
                         g2.DrawLine(Drawing.Pens.Lime, 1, 14, 14, 14)
+                        g2.Dispose()
 
                         ' The 32 px image repeats the 16 px layout at double scale. Each bar is
                         ' two adjacent rows, 4 px apart, from rows 0-1 down to rows 28-29.
@@ -331,6 +332,7 @@ exitsub:
 
                         g.DrawLine(Drawing.Pens.Lime, 1, 28, 30, 28)
                         g.DrawLine(Drawing.Pens.Lime, 1, 29, 30, 29)
+                        g.Dispose()
 
                         CurrentMemoryUsageString = _NewText
 
@@ -339,7 +341,13 @@ exitsub:
                         Try
                             NewToolBarButton = New Act.UI.Core.CommandBarButton(_NewText, _NewText, Nothing, urn, Bigimage, LittleImage)
                         Catch ex As Exception
-                            Exit Sub
+                            ' The error passes to the handler below, which logs it; the text is
+                            ' cleared so the same MB value is repainted, and the refresh timer is
+                            ' still re-enabled.
+                            CurrentMemoryUsageString = String.Empty
+                            Bigimage.Dispose()
+                            LittleImage.Dispose()
+                            Throw
                         End Try
 
                         Select Case PreferencesMemory.GetValue("ToolBarDisplayStyle")
@@ -488,6 +496,8 @@ exitsub:
 
                                         Catch e1 As Exception
                                             Gallanex.Common.Utilities.LogError.Write(e1, "CreateObject=Word.Application")
+                                            Windows.Forms.Cursor.Current = CursorsImpact
+                                            Exit Sub
 
                                         Finally
                                             ' Close is wrapped on its own because there may be no
