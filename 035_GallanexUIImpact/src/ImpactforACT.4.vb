@@ -88,6 +88,8 @@ Partial Public Class ImpactforACT
             RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
         End If
 
+        RemoveHandler HostApplication.ViewLoaded, AddressOf HostApplication_ViewLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
         RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
         RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
         RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading

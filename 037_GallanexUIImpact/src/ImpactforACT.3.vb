@@ -323,6 +323,10 @@ Partial Public Class ImpactforACT
             tmrRefreshNavBar.Enabled = False
             If UltraExplorerBar Is Nothing Then
                 UltraExplorerBar = CType(ACTAPPFunctions.FindControl("ultraExplorerBar1", HostApplication), UltraExplorerBar)
+                If UltraExplorerBar Is Nothing Then
+                    tmrRefreshNavBar.Enabled = True
+                    Exit Sub
+                End If
                 AddHandler UltraExplorerBar.GroupClick, AddressOf ImpactforACT_UltraExplorerBar_GroupClick
                 AddHandler UltraExplorerBar.VisibleChanged, AddressOf UltraExplorerBar_VisibleChanged
                 tmrRefreshNavBar.Enabled = True
@@ -437,6 +441,8 @@ Partial Public Class ImpactforACT
             RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
         End If
 
+        RemoveHandler HostApplication.ViewLoaded, AddressOf HostApplication_ViewLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
         RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
         RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
         RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
