@@ -753,11 +753,11 @@ Partial Public Class ImpactforACT
     ''' exception reaches the toolbar's Click dispatch.
     ''' </summary>
     Public Sub tbACTCalendarMoveFoward_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MoveNext()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.MoveNext()
     End Sub
 
     Public Sub tbACTCalendarMovePrevious_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MovePrevious()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.MovePrevious()
     End Sub
 
     ''' <summary>
@@ -765,7 +765,7 @@ Partial Public Class ImpactforACT
     ''' the host.
     ''' </summary>
     Public Sub tbACTCalendarToday_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.GoToToday()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.GoToToday()
     End Sub
 
 End Class

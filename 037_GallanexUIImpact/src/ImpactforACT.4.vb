@@ -176,7 +176,7 @@ Partial Public Class ImpactforACT
     ''' cannot be found is left unhooked.
     ''' </summary>
     Private Sub AddhandlersContacts()
-        RemovehandlersTasks()
+        RemovehandlersContacts()
 
         tbACTContactListMoveFirst = ACTAPPFunctions.GetToolBarinACT("CONTACT LIST TOOLBAR", "act-ui://com.act/custom/contactnav/start", HostApplication)
         If tbACTContactListMoveFirst IsNot Nothing Then AddHandler tbACTContactListMoveFirst.Click, AddressOf tbACTContactListMoveFirst_Click
@@ -413,15 +413,15 @@ Partial Public Class ImpactforACT
 #Region " Toolbars "
 
     Public Sub tbACTCalendarMoveFoward_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MoveNext()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.MoveNext()
     End Sub
 
     Public Sub tbACTCalendarMovePrevious_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.MovePrevious()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.MovePrevious()
     End Sub
 
     Public Sub tbACTCalendarToday_Click(ByVal CommandBarControl As Object, ByVal e As System.EventArgs)
-        UsrViewCalendar.GoToToday()
+        If UsrViewCalendar IsNot Nothing Then UsrViewCalendar.GoToToday()
     End Sub
 
 
