@@ -295,6 +295,7 @@ Implements IPlugin
 					' object.
 					Dim openform As New frmAboutImpact(Me.HostApplication, Me.HostFramework, odsSubEntities, AssemblyInfo, Me.ProductMode, Me.ApplicationMode, GallanexEnumorators.PluginMode.Impact, String.Empty, String.Empty, Preferences, Me.PreferencesContactList, Me.PreferencesGroupList, Me.PreferencesCompanyList, Me.PreferencesCalendar, Me.PreferencesTaskList, Me.PreferencesOpportunityList, Me.PreferencesReportRuntime, Me.PreferencesMemory)
 					openform.ShowDialog(Me.HostApplication)
+					openform.Dispose()
 					RemoveHandler frmAboutImpact.PreferencesSaved, AddressOf PreferencesSaved
 				Case GallanexEnumorators.PluginMode.TaskList
 					' The task list view is created first if missing, because OpenAbout and
@@ -328,6 +329,7 @@ Implements IPlugin
 		Try
 			Dim openform As New Gallanex.Common.ImportEngine.frmImporter(Me.HostFramework, Preferences)
 			openform.ShowDialog(Me.HostApplication)
+			openform.Dispose()
 			' All custom views are refreshed after the importer closes, so imported records appear
 			' without switching views.
 			Me.RefreshAllViewCustom()
@@ -442,7 +444,14 @@ Implements IPlugin
 						Dim m_ImageFileName As String = System.Windows.Forms.Application.StartupPath & "\Plugins\Gallanex.Custom.BigEasyLogo.jpg"
 						' The panel's first child is cast to a PictureBox. If it is not one, the
 						' cast throws and the outer handler logs it.
-						If System.IO.File.Exists(m_ImageFileName) Then DirectCast(ACTAPPFunctions.FindControl("brandingTablePanel", Me.HostApplication).Controls(0), System.Windows.Forms.PictureBox).Image = New System.Drawing.Bitmap(m_ImageFileName)
+						If System.IO.File.Exists(m_ImageFileName) Then
+							Dim logoBox As System.Windows.Forms.PictureBox = DirectCast(ACTAPPFunctions.FindControl("brandingTablePanel", Me.HostApplication).Controls(0), System.Windows.Forms.PictureBox)
+							Dim previousImage As System.Drawing.Image = logoBox.Image
+							Using fileImage As New System.Drawing.Bitmap(m_ImageFileName)
+								logoBox.Image = New System.Drawing.Bitmap(fileImage)
+							End Using
+							If Not previousImage Is Nothing Then previousImage.Dispose()
+						End If
 					End If
 				End If
 			End If
