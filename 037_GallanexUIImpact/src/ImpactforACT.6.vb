@@ -139,6 +139,9 @@ Partial Public Class ImpactforACT
 				Case "Act.UI.IReportListView"
 					HostApplication_CurrentViewChangedToReports()
 
+			End Select
+
+			Select Case HostApplication.CurrentViewName
 				Case "Act.UI.IContactDetailView", "Act.UI.ICompanyDetailView", "Act.UI.IGroupDetailView", "Act.UI.IOpportunityDetailView"
 					ImpactDetailsViewUpdate(False)
 			End Select
