@@ -589,13 +589,14 @@ Partial Public Class ImpactforACT
 #Region "ACTAppState_LayoutChanging"
     ''' <summary>
     ''' Resets the rename flag and removes the added tabs before a layout change. Exceptions are
-    ''' ignored so the layout change is not blocked.
+    ''' logged so the layout change is not blocked.
     ''' </summary>
     Private Sub ACTAppState_LayoutChanging(ByVal layoutFileInfo As Act.UI.LayoutDesigner.LayoutFileInfo, ByVal cea As System.ComponentModel.CancelEventArgs)
         Try
             FirstTimeLoadRenameViews = False
             ImpactDetailsViewRemoveTabs()
         Catch ex As Exception
+            LogError.Write(ex, "ACTAppState_LayoutChanging")
         End Try
     End Sub
 #End Region

@@ -28,7 +28,7 @@ Partial Public Class ImpactforACT
             FirstTimeLoadRenameViews = False
             ImpactDetailsViewRemoveTabs()
         Catch ex As Exception
-
+            Common.Utilities.LogError.Write(ex, "ACTAppState_LayoutChanging")
         End Try
     End Sub
     Private Sub ACTAppState_LayoutChanged(ByVal layoutFileInfo As Act.UI.LayoutDesigner.LayoutFileInfo)

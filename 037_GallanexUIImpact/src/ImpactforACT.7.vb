@@ -401,7 +401,7 @@ Partial Public Class ImpactforACT
 
     ''' <summary>
     ''' The flag is reset and the custom tabs are removed before the new layout loads. Errors
-    ''' are discarded without logging, and cea is never changed, so the layout change always
+    ''' are logged, and cea is never changed, so the layout change always
     ''' goes ahead.
     ''' </summary>
     Private Sub ACTAppState_LayoutChanging(ByVal layoutFileInfo As Act.UI.LayoutDesigner.LayoutFileInfo, ByVal cea As CancelEventArgs)
@@ -412,6 +412,7 @@ Partial Public Class ImpactforACT
 
 
         Catch ex As Exception
+            LogError.Write(ex, "ACTAppState_LayoutChanging")
         End Try
     End Sub
 
