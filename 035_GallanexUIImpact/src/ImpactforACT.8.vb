@@ -275,6 +275,11 @@ Partial Public Class ImpactforACT
                 Case False
                     If Not usrViewReports Is Nothing Then
                         usrViewReports.Visible = False
+                        If usrViewReports.Parent IsNot Nothing Then
+                            For Each ctrl As Control In usrViewReports.Parent.Controls
+                                If ctrl.Name <> "usrViewReports" Then ctrl.Visible = True
+                            Next
+                        End If
                     End If
                     Exit Sub
                 Case True
@@ -302,6 +307,7 @@ Partial Public Class ImpactforACT
                         usrViewReports.SendToBack()
                         usrViewReports.RefreshReportsGrid(False)    'False = REFRESH FROM ENTITY
                     End If
+                    usrViewReports.Visible = True
 
 
                     ' Replace mode hides every sibling and fills the parent with the reports

@@ -208,6 +208,7 @@ Partial Public Class ImpactforACT
                     usrViewReports.SendToBack()
                     usrViewReports.RefreshReportsGrid(False)
                 End If
+                usrViewReports.Visible = True
                 ' With ReplaceView on, every sibling is hidden and the panel fills the whole area.
                 If usrViewReports.getPreferences.GetValue("ReplaceView") = "TRUE" Then
                     For Each oControl As Control In oView.parent.Controls
@@ -234,6 +235,11 @@ Partial Public Class ImpactforACT
                 ' disposed.
                 If Not usrViewReports Is Nothing Then
                     usrViewReports.Visible = False
+                    If usrViewReports.Parent IsNot Nothing Then
+                        For Each oControl As Control In usrViewReports.Parent.Controls
+                            If oControl.Name <> "usrViewReports" Then oControl.Visible = True
+                        Next
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -259,7 +265,7 @@ Partial Public Class ImpactforACT
                 ' logged.
                 Dim oGrid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Grid", HostApplication.CurrentView)
                 Dim oForm As Control = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("usrViewContactList", oGrid.Parent)
-                If oForm Is Nothing OrElse oForm.IsDisposed Then
+                If oForm Is Nothing OrElse oForm.IsDisposed OrElse loFormFloat Then
                     If usrViewContactList Is Nothing OrElse usrViewContactList.IsDisposed Then
                         CreateCustomViewContactList(True)
                     End If
@@ -273,6 +279,11 @@ Partial Public Class ImpactforACT
                         ' A floating list does not follow the current contact, so its handlers are
                         ' removed.
                         RemovehandlersContacts()
+                        oGrid.Visible = True
+                        For Each oControl As Control In oGrid.Parent.Controls
+                            If oControl.Name <> "usrViewContactList" Then oControl.Visible = True
+                        Next
+                        usrViewContactList.Visible = True
                         ' The floating window is created once and reused, so the notice below
                         ' appears only on first creation.
                         If oFormContainerContactList Is Nothing OrElse oFormContainerContactList.IsDisposed Then
@@ -281,6 +292,7 @@ Partial Public Class ImpactforACT
                             oFormContainerContactList.Show()
                             MessageBox.Show("The contact list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerContactList.Controls.Add(usrViewContactList)
                             oFormContainerContactList.Show()
                         End If
                     End If
@@ -335,7 +347,7 @@ Partial Public Class ImpactforACT
                 Dim oForm As Control = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("usrViewGroupList", oGrid.Parent)
                 ' The group list is added only if it is not already under the grid's parent, so
                 ' repeated calls do not add duplicates.
-                If oForm Is Nothing OrElse oForm.IsDisposed Then
+                If oForm Is Nothing OrElse oForm.IsDisposed OrElse loFormFloat Then
                     If usrViewGroupList Is Nothing OrElse usrViewGroupList.IsDisposed Then
                         CreateCustomViewGroupList(True)
                     End If
@@ -345,12 +357,18 @@ Partial Public Class ImpactforACT
                         usrViewGroupList.RefreshGroup(HostApplication.ApplicationState.CurrentGroup)
                     Else
                         RemovehandlersGroups()
+                        oGrid.Visible = True
+                        For Each oControl As Control In oGrid.Parent.Controls
+                            If oControl.Name <> "usrViewGroupList" Then oControl.Visible = True
+                        Next
+                        usrViewGroupList.Visible = True
                         If oFormContainerGroupList Is Nothing OrElse oFormContainerGroupList.IsDisposed Then
                             oFormContainerGroupList = New frmContainer(HostApplication, HostFramework, usrViewGroupList, "Impact - Group List Plus")
                             oFormContainerGroupList.Controls.Add(usrViewGroupList)
                             oFormContainerGroupList.Show()
                             MessageBox.Show("The group list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerGroupList.Controls.Add(usrViewGroupList)
                             oFormContainerGroupList.Show()
                         End If
                     End If

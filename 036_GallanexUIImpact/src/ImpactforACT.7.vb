@@ -71,6 +71,10 @@ Partial Public Class ImpactforACT
                         ' Company handlers are attached only while docked. Floating detaches them,
                         ' so host events do not drive the floating view through them.
                         RemovehandlersCompanies()
+                        oGrid.Visible = True
+                        For Each loControl As Control In oGrid.Parent.Controls
+                            If loControl.Name <> "usrViewCompanyList" Then loControl.Visible = True
+                        Next
                         usrViewCompanyList.Visible = True
                         If oFormContainerCompanyList Is Nothing OrElse oFormContainerCompanyList.IsDisposed Then
                             oFormContainerCompanyList = New frmContainer(HostApplication, HostFramework, usrViewCompanyList, "Impact - Company List Plus")
@@ -150,6 +154,10 @@ Partial Public Class ImpactforACT
                         UsrViewCalendar.RefreshCalendar()
                     Else
                         RemovehandlersCalendar()
+                        oCalendar.Visible = True
+                        For Each Control As Control In oCalendar.parent.Controls
+                            If Control.Name <> "UsrViewCalendar" Then Control.Visible = True
+                        Next
                         UsrViewCalendar.Visible = True
                         If oFormContainerCalendar Is Nothing OrElse oFormContainerCalendar.IsDisposed Then
                             oFormContainerCalendar = New frmContainer(HostApplication, HostFramework, UsrViewCalendar, "Impact - Calendar View Plus")
@@ -216,6 +224,10 @@ Partial Public Class ImpactforACT
                         UsrViewTaskList.BindSelectorsFirstTime()
                     Else
                         RemovehandlersTasks()
+                        oGrid.Visible = True
+                        For Each Control As Control In oGrid.parent.Controls
+                            If Control.Name <> "UsrViewTaskList" Then Control.Visible = True
+                        Next
                         UsrViewTaskList.Visible = True
                         If oFormContainerTaskList Is Nothing OrElse oFormContainerTaskList.IsDisposed Then
                             oFormContainerTaskList = New frmContainer(HostApplication, HostFramework, UsrViewTaskList, "Impact - Task List Plus")
@@ -280,6 +292,10 @@ Partial Public Class ImpactforACT
                         UsrViewOpportunityList.RefreshOpportunityListPlus()
                     Else
                         RemovehandlersOpportunities()
+                        oGrid.Visible = True
+                        For Each Control As Control In oGrid.parent.Controls
+                            If Control.Name <> "UsrViewOpportunityList" And Control.Name <> "lnForward" And Control.Name <> "lnEnd" And Control.Name <> "lnBegin" And Control.Name <> "lnBackward" Then Control.Visible = True
+                        Next
                         UsrViewOpportunityList.Visible = True
                         If oFormContainerOpportunityList Is Nothing OrElse oFormContainerOpportunityList.IsDisposed Then
                             oFormContainerOpportunityList = New frmContainer(HostApplication, HostFramework, UsrViewOpportunityList, "Impact - Opportunity Plus")

@@ -44,6 +44,7 @@ Partial Public Class ImpactforACT
                     usrViewReports.SendToBack()
                     usrViewReports.RefreshReportsGrid(False)
                 End If
+                usrViewReports.Visible = True
 
                 ' Whether to replace the view completely
                 If usrViewReports.getPreferences.GetValue("ReplaceView") = "TRUE" Then
@@ -69,7 +70,14 @@ Partial Public Class ImpactforACT
 
             Else
                 ' Hide the view
-                If Not usrViewReports Is Nothing Then usrViewReports.Visible = False
+                If Not usrViewReports Is Nothing Then
+                    usrViewReports.Visible = False
+                    If usrViewReports.Parent IsNot Nothing Then
+                        For Each oChildControl As Control In usrViewReports.Parent.Controls
+                            If oChildControl.Name <> "usrViewReports" Then oChildControl.Visible = True
+                        Next
+                    End If
+                End If
             End If
 
         Catch ex As Exception
@@ -99,7 +107,7 @@ Partial Public Class ImpactforACT
                 Dim oViewContainer As Control = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("usrViewContactList", oViewGrid.Parent)
                 ' In floating mode the view is never added to the grid's parent. This branch then
                 ' runs on every call, and an existing window is only shown again.
-                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed Then
+                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed OrElse loFormFloat Then
                     If usrViewContactList Is Nothing OrElse usrViewContactList.IsDisposed Then CreateCustomViewContactList(True)
 
                     If Not loFormFloat Then
@@ -111,6 +119,11 @@ Partial Public Class ImpactforACT
                         usrViewContactList.RefreshContact(HostApplication.ApplicationState.CurrentContact)
                     Else
                         RemovehandlersContacts()
+                        oViewGrid.Visible = True
+                        For Each oChildControl As Control In (oViewGrid.Parent.Controls)
+                            If oChildControl.Name <> "usrViewContactList" Then oChildControl.Visible = True
+                        Next
+                        usrViewContactList.Visible = True
 
                         If oFormContainerContactList Is Nothing OrElse oFormContainerContactList.IsDisposed Then
                             oFormContainerContactList = New frmContainer(HostApplication, HostFramework, usrViewContactList, "Impact - Contact List Plus")
@@ -122,6 +135,7 @@ Partial Public Class ImpactforACT
                             ' an existing one is shown again.
                             MessageBox.Show("The contact list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerContactList.Controls.Add(usrViewContactList)
                             oFormContainerContactList.Show()
                         End If
                     End If
@@ -134,8 +148,8 @@ Partial Public Class ImpactforACT
 
                 If Not loFormFloat Then
                     ' Because loFormFloat is False in this block, the host grid and every sibling
-                    ' are hidden and only the custom list stays visible. Floating mode leaves the
-                    ' host grid as it was.
+                    ' are hidden and only the custom list stays visible. Floating mode shows the
+                    ' host grid again.
                     oViewGrid.Visible = loFormFloat
                     For Each oChildControl As Control In (oViewGrid.Parent.Controls)
                         If oChildControl.Name <> "usrViewContactList" Then
@@ -180,7 +194,7 @@ Partial Public Class ImpactforACT
 
                 Dim oViewGrid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Grid", HostApplication.CurrentView)
                 Dim oViewContainer As Control = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("usrViewGroupList", oViewGrid.Parent)
-                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed Then
+                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed OrElse loFormFloat Then
                     If usrViewGroupList Is Nothing OrElse usrViewGroupList.IsDisposed Then CreateCustomViewGroupList(True)
 
                     If Not loFormFloat Then
@@ -190,6 +204,11 @@ Partial Public Class ImpactforACT
                         usrViewGroupList.RefreshGroup(HostApplication.ApplicationState.CurrentGroup)
                     Else
                         RemovehandlersGroups()
+                        oViewGrid.Visible = True
+                        For Each oChildControl As Control In (oViewGrid.Parent.Controls)
+                            If oChildControl.Name <> "usrViewGroupList" Then oChildControl.Visible = True
+                        Next
+                        usrViewGroupList.Visible = True
 
                         If oFormContainerGroupList Is Nothing OrElse oFormContainerGroupList.IsDisposed Then
                             oFormContainerGroupList = New frmContainer(HostApplication, HostFramework, usrViewGroupList, "Impact - Group List Plus")
@@ -197,6 +216,7 @@ Partial Public Class ImpactforACT
                             oFormContainerGroupList.Show()
                             MessageBox.Show("The group list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerGroupList.Controls.Add(usrViewGroupList)
                             oFormContainerGroupList.Show()
                         End If
                     End If
@@ -249,7 +269,7 @@ Partial Public Class ImpactforACT
 
                 Dim oViewGrid As Object = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("Grid", HostApplication.CurrentView)
                 Dim oViewContainer As Control = Gallanex.Common.Classes.ACTAPPFunctions.FindControl("usrViewCompanyList", oViewGrid.Parent)
-                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed Then
+                If oViewContainer Is Nothing OrElse oViewContainer.IsDisposed OrElse loFormFloat Then
                     If usrViewCompanyList Is Nothing OrElse usrViewCompanyList.IsDisposed Then CreateCustomViewCompanyList(True)
 
                     If Not loFormFloat Then
@@ -259,6 +279,11 @@ Partial Public Class ImpactforACT
                         usrViewCompanyList.RefreshCompany(HostApplication.ApplicationState.CurrentCompany)
                     Else
                         RemovehandlersCompanies()
+                        oViewGrid.Visible = True
+                        For Each oChildControl As Control In (oViewGrid.Parent.Controls)
+                            If oChildControl.Name <> "usrViewCompanyList" Then oChildControl.Visible = True
+                        Next
+                        usrViewCompanyList.Visible = True
 
                         If oFormContainerCompanyList Is Nothing OrElse oFormContainerCompanyList.IsDisposed Then
                             oFormContainerCompanyList = New frmContainer(HostApplication, HostFramework, usrViewCompanyList, "Impact - Company List Plus")
@@ -266,6 +291,7 @@ Partial Public Class ImpactforACT
                             oFormContainerCompanyList.Show()
                             MessageBox.Show("The company list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerCompanyList.Controls.Add(usrViewCompanyList)
                             oFormContainerCompanyList.Show()
                         End If
                     End If

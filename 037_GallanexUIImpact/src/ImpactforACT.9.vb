@@ -46,9 +46,9 @@ Partial Public Class ImpactforACT
                 Dim aFoundCalendarControl = ACTAPPFunctions.FindControl("UsrViewCalendar", CType(aContainer.Parent, Control))
 
                 ' A new view is created and added only when none is hosted. If one is already
-                ' there, it is only refreshed, so repeated calls never stack duplicate
-                ' controls.
-                If aFoundCalendarControl Is Nothing OrElse aFoundCalendarControl.IsDisposed = True Then
+                ' there, it is only refreshed unless the float preference is on, so repeated
+                ' calls never stack duplicate controls.
+                If aFoundCalendarControl Is Nothing OrElse aFoundCalendarControl.IsDisposed = True OrElse loFormFloat Then
                     If UsrViewCalendar Is Nothing OrElse UsrViewCalendar.IsDisposed = True Then
                         CreateCustomViewCalendarView(True)
                     End If
@@ -61,6 +61,11 @@ Partial Public Class ImpactforACT
                         UsrViewCalendar.RefreshCalendar()
                     Else
                         RemovehandlersCalendar()
+                        aContainer.Visible = True
+                        For Each oControl As Control In aContainer.parent.Controls
+                            If oControl.Name <> "UsrViewCalendar" Then oControl.Visible = True
+                        Next
+                        UsrViewCalendar.Visible = True
                         If oFormContainerCalendar Is Nothing OrElse oFormContainerCalendar.IsDisposed Then
                             oFormContainerCalendar = New frmContainer(HostApplication, HostFramework, UsrViewCalendar, "Impact - Calendar View Plus")
                             ' The same control is given to the form and then added to its
@@ -72,6 +77,7 @@ Partial Public Class ImpactforACT
                             ' Later calls just show the existing form again.
                             MessageBox.Show("The calendar is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerCalendar.Controls.Add(UsrViewCalendar)
                             oFormContainerCalendar.Show()
                         End If
                     End If
@@ -80,7 +86,7 @@ Partial Public Class ImpactforACT
                 End If
                 ' When embedded, every sibling, including the built-in container, is hidden.
                 ' The custom view is shown and brought to the front. In floating mode the host
-                ' layout is left unchanged.
+                ' layout was shown again above.
                 If loFormFloat = False Then
                     aContainer.Visible = loFormFloat
                     For Each oControl As Control In aContainer.parent.Controls
@@ -126,7 +132,7 @@ Partial Public Class ImpactforACT
                 Dim aContainer As Object = ACTAPPFunctions.FindControl("theGrid", CType(HostApplication.CurrentView, Control))
                 Dim aFoundTaskListControl = ACTAPPFunctions.FindControl("UsrViewTaskList", CType(aContainer.Parent, Control))
 
-                If aFoundTaskListControl Is Nothing OrElse aFoundTaskListControl.IsDisposed = True Then
+                If aFoundTaskListControl Is Nothing OrElse aFoundTaskListControl.IsDisposed = True OrElse loFormFloat Then
                     If UsrViewTaskList Is Nothing OrElse UsrViewTaskList.IsDisposed = True Then
                         CreateCustomViewTaskList(True)
                     End If
@@ -138,12 +144,18 @@ Partial Public Class ImpactforACT
                         UsrViewTaskList.BindSelectorsFirstTime()
                     Else
                         RemovehandlersTasks()
+                        aContainer.Visible = True
+                        For Each oControl As Control In aContainer.parent.Controls
+                            If oControl.Name <> "UsrViewTaskList" Then oControl.Visible = True
+                        Next
+                        UsrViewTaskList.Visible = True
                         If oFormContainerTaskList Is Nothing OrElse oFormContainerTaskList.IsDisposed Then
                             oFormContainerTaskList = New frmContainer(HostApplication, HostFramework, UsrViewTaskList, "Impact - Task List Plus")
                             oFormContainerTaskList.Controls.Add(UsrViewTaskList)
                             oFormContainerTaskList.Show()
                             MessageBox.Show("The task list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerTaskList.Controls.Add(UsrViewTaskList)
                             oFormContainerTaskList.Show()
                         End If
                     End If
@@ -192,7 +204,7 @@ Partial Public Class ImpactforACT
                 Dim aContainer As Object = ACTAPPFunctions.FindControl("oppGrid", CType(HostApplication.CurrentView, Control))
                 Dim aFoundOpportunityListControl = ACTAPPFunctions.FindControl("UsrViewOpportunityList", CType(aContainer.Parent, Control))
 
-                If aFoundOpportunityListControl Is Nothing OrElse aFoundOpportunityListControl.IsDisposed = True Then
+                If aFoundOpportunityListControl Is Nothing OrElse aFoundOpportunityListControl.IsDisposed = True OrElse loFormFloat Then
                     If UsrViewOpportunityList Is Nothing OrElse UsrViewOpportunityList.IsDisposed = True Then
                         CreateCustomViewOpportunityList(True)
                     End If
@@ -202,12 +214,18 @@ Partial Public Class ImpactforACT
                         UsrViewOpportunityList.RefreshOpportunityListPlus()
                     Else
                         RemovehandlersOpportunities()
+                        aContainer.Visible = True
+                        For Each oControl As Control In aContainer.parent.Controls
+                            If oControl.Name <> "UsrViewOpportunityList" And oControl.Name <> "lnForward" And oControl.Name <> "lnEnd" And oControl.Name <> "lnBegin" And oControl.Name <> "lnBackward" Then oControl.Visible = True
+                        Next
+                        UsrViewOpportunityList.Visible = True
                         If oFormContainerOpportunityList Is Nothing OrElse oFormContainerOpportunityList.IsDisposed Then
                             oFormContainerOpportunityList = New frmContainer(HostApplication, HostFramework, UsrViewOpportunityList, "Impact - Opportunity Plus")
                             oFormContainerOpportunityList.Controls.Add(UsrViewOpportunityList)
                             oFormContainerOpportunityList.Show()
                             MessageBox.Show("The opportunity list is now on the toolbar and can be moved into a second monitor." & vbCr & vbCr & "Please use the toolbar icon at the bottom of your screen to access." & vbCr & vbCr & "ACT! will now come forward.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
                         Else
+                            oFormContainerOpportunityList.Controls.Add(UsrViewOpportunityList)
                             oFormContainerOpportunityList.Show()
                         End If
                     End If
