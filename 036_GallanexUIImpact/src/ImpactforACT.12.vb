@@ -153,7 +153,7 @@ Partial Public Class ImpactforACT
                     '--- Decimal
                 Case Act.Framework.Database.FieldDataType.Decimal
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> String.Empty Then
                             Dim value As Decimal = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 value = Convert.ToDecimal(objResults.ToString())
@@ -319,11 +319,10 @@ Partial Public Class ImpactforACT
                 '---   So just to make sure that we are clear, we'll replace the 'X' with '*'
                 '---   because people create the Math expressions
                 Dim oParser As New Bestcode.MathParser.MathParser
-                ' Every X or x becomes *, including letters inside names, so "max(2,3)" would
-                ' reach the parser as "ma*(2,3)". On this path x can be used only as the
-                ' multiplication sign.
-                txtexpression = txtexpression.Replace("X", "*")
-                txtexpression = txtexpression.Replace("x", "*")
+                ' An X or x becomes * unless a letter comes before it, so letters inside names
+                ' stay: "2 x 3" becomes "2 * 3", and "max(2,3)" reaches the parser as it is.
+                txtexpression = System.Text.RegularExpressions.Regex.Replace(txtexpression, "(?<![A-Za-z])X", "*")
+                txtexpression = System.Text.RegularExpressions.Regex.Replace(txtexpression, "(?<![A-Za-z])x", "*")
                 oParser.Expression = txtexpression
                 oParser.OptimizationOn = True
                 ' The parser result is passed on as text formatted with the current culture, so

@@ -1,6 +1,7 @@
 #Region " Imports "
 
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Imports Gallanex.Common.Utilities
 Imports Gallanex.Common.Classes
@@ -19,8 +20,8 @@ Partial Public Class ImpactforACT
     ''' <summary>
     ''' Writes one formula result into the current contact, converted to the field's type. It
     ''' returns False for a missing descriptor, a Calculated or Link field, or a failed
-    ''' conversion. Errors thrown outside the per-type blocks are logged, and the method still
-    ''' returns True.
+    ''' conversion. Errors thrown outside the per-type blocks are logged, and the method
+    ''' returns False.
     ''' </summary>
     Private Function Math_UpdateContact(ByVal ResultsFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor, ByVal cRow As DataRow, ByVal objResults As Object, ByVal isTxtExpressionGood As Boolean) As Boolean
 
@@ -144,7 +145,7 @@ Partial Public Class ImpactforACT
 
                 Case FieldDataType.Number
                     Try
-                        If isTxtExpressionGood And (objResults <> Nothing) Then
+                        If isTxtExpressionGood And Not (objResults Is Nothing OrElse objResults.ToString() = "") Then
 
                             Dim objnewValue As Decimal
 
@@ -172,7 +173,7 @@ Partial Public Class ImpactforACT
 
                 Case FieldDataType.Integer
                     Try
-                        If isTxtExpressionGood And (objResults <> Nothing) Then
+                        If isTxtExpressionGood And Not (objResults Is Nothing OrElse objResults.ToString() = "") Then
 
                             Dim objnewValue As Integer = 0
 
@@ -206,7 +207,7 @@ Partial Public Class ImpactforACT
 
                 Case FieldDataType.Boolean
                     Try
-                        If isTxtExpressionGood And (objResults <> Nothing) Then
+                        If isTxtExpressionGood And Not (objResults Is Nothing OrElse objResults.ToString() = "") Then
                             Dim objnewValue As Boolean = False
                             If objResults.GetType.ToString = "System.String" Then
                                 Select Case objResults.ToString.ToUpper
@@ -257,6 +258,7 @@ Partial Public Class ImpactforACT
 
         Catch ex As Exception
             LogError.Write(ex, "UpdateMathFieldResultsContact")
+            Return False
         End Try
 
         Return True
@@ -286,10 +288,10 @@ Partial Public Class ImpactforACT
 
             Else
                 Dim HostMathParser As New MathParser()
-                ' Every X or x is replaced here, including letters inside names. For example
-                ' "3 x 4" becomes "3 * 4", but "max(1,2)" becomes "ma*(1,2)".
-                txtexpression = txtexpression.Replace("X", "*")
-                txtexpression = txtexpression.Replace("x", "*")
+                ' An X or x is replaced unless a letter comes before it, so letters inside
+                ' names stay. For example "3 x 4" becomes "3 * 4", and "max(1,2)" is kept.
+                txtexpression = Regex.Replace(txtexpression, "(?<![A-Za-z])X", "*")
+                txtexpression = Regex.Replace(txtexpression, "(?<![A-Za-z])x", "*")
 
                 HostMathParser.Expression = txtexpression
                 HostMathParser.OptimizationOn = True
