@@ -34,6 +34,7 @@ Public Class frmEmailTemplates
     Private Const SHGFI_LARGEICON As Integer = &H0
 
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Public Declare Function ExtractIcon Lib "shell32.dll" _
         Alias "ExtractIconA" (ByVal hInst As Integer, _
         ByVal lpszExeFileName As String, ByVal nIconIndex As Integer) As Integer
@@ -89,10 +90,16 @@ Public Class frmEmailTemplates
                     ' hIcon. The same structure is reused for every row.
                     myHWND = SHGetFileInfo(sFileName, 0, myFileInfo, Marshal.SizeOf(myFileInfo), SHGFI_ICON Or SHGFI_SMALLICON)
                     Try
-                        myIcon = Drawing.Icon.FromHandle(myFileInfo.hIcon)
+                        Dim tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(myFileInfo.hIcon)
+                        myIcon = DirectCast(tmpIcon.Clone(), Drawing.Icon)
+                        tmpIcon.Dispose()
                     Catch ex As Exception
                         LogError.Write(ex, "myIcon")
                     End Try
+                    If myFileInfo.hIcon <> IntPtr.Zero Then
+                        DestroyIcon(myFileInfo.hIcon)
+                        myFileInfo.hIcon = IntPtr.Zero
+                    End If
                 Else
                 End If
 
@@ -126,9 +133,9 @@ Public Class frmEmailTemplates
                     myItems(1) = CStr(TemplateDataRow.Item("EmailTemplateLocation"))
                     myItems(2) = CStr(TemplateDataRow.Item("EmailTemplateType"))
 
-                    Dim myLVI As ListViewItem = New ListViewItem(myItems, nIndex)
+                    Dim myLVI As ListViewItem = New ListViewItem(myItems, If(myIcon Is Nothing, -1, ImageList1.Images.Count - 1))
                     ListView1.Items.Add(myLVI)
-                    ' Counts listed rows only and is used as each new item's image index.
+                    ' Counts listed rows only.
                     nIndex = nIndex + 1
                 End If
             Next
