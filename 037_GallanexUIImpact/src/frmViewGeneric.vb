@@ -190,7 +190,7 @@ Public Class frmViewGeneric
 
 #Region "Private Methods"
     Public Sub RefreshList(ByVal forceRefresh As Boolean)
-        usrViewGeneric.RefreshList(True)
+        usrViewGeneric.RefreshList(forceRefresh)
     End Sub
 #End Region
 End Class
