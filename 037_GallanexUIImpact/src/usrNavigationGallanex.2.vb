@@ -37,10 +37,10 @@ Partial Public Class usrNavigationGallanex
             Try
                 Dim count As Integer = 0
                 LookupsToSave = Preferences.GetValue("StartupRememberLookupsCount")
-                ' Copies rows 0 through LookupsToSave inclusive. When fewer rows exist, indexing
+                ' Copies rows 0 through LookupsToSave - 1. When fewer rows exist, indexing
                 ' past the end throws and the inner catch ends the copy, keeping what was
                 ' imported. For example, with a setting of 10 and 4 rows, rows 0 to 3 are written.
-                Do While count <= LookupsToSave
+                Do While count < LookupsToSave
                     TempDS.Tables(0).ImportRow(Rows(count))
                     count = count + 1
                 Loop
@@ -324,8 +324,8 @@ Partial Public Class usrNavigationGallanex
                                 If row("ContactID").ToString = GridEX_Favorites.GetRow(GridEX_Favorites.Row).DataRow.item("ContactID").ToString Then
                                     oDSFavorites.Tables(0).Rows.Remove(row)
                                     oDSFavorites.Tables(0).AcceptChanges()
-                                    If GridEX_Lookups.Row > oDSFavorites.Tables(0).Rows.Count Then
-                                        GridEX_Lookups.Row = oDSFavorites.Tables(0).Rows.Count
+                                    If GridEX_Favorites.Row > oDSFavorites.Tables(0).Rows.Count - 1 Then
+                                        GridEX_Favorites.Row = oDSFavorites.Tables(0).Rows.Count - 1
                                     End If
                                     GridEX_Favorites.Refetch()
                                     GridEX_Favorites.Refresh()
@@ -434,6 +434,7 @@ Partial Public Class usrNavigationGallanex
                     Case "UiTPFavorites"
                         CustomizeColumns.ShowDialog(GridEX_Favorites)
                 End Select
+                CustomizeColumns.Dispose()
 
             Case "mnuGrid_ColumnHeaders"
                 Select Case UiTab1.SelectedTab.Name
