@@ -69,14 +69,18 @@ Partial Public Class usrNavigationGallanex
                 ' AppLookupFolder is joined directly to the key, so it must already end with a
                 ' path separator.
                 afsQryFile = New FileStream(AppLookupFolder + sFilterKey + ".qry", FileMode.Open)
-                Dim CriteriaList As Act.Framework.Lookups.Criteria() = HostApplication.ActFramework.Lookups.LoadLookupCriteria(afsQryFile)
-                afsQryFile.Close()
+                Dim CriteriaList As Act.Framework.Lookups.Criteria()
+                Using afsQryFile
+                    CriteriaList = HostApplication.ActFramework.Lookups.LoadLookupCriteria(afsQryFile)
+                End Using
                 HostApplication.UILookupManager.ShowAdvancedQuery(CriteriaList)
 
             Case "LOOKUP-!"
                 afsQryFile = New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries" & "\" & sFilterKey & ".qry", FileMode.Open)
-                Dim CriteriaList As Act.Framework.Lookups.Criteria() = HostApplication.ActFramework.Lookups.LoadLookupCriteria(afsQryFile)
-                afsQryFile.Close()
+                Dim CriteriaList As Act.Framework.Lookups.Criteria()
+                Using afsQryFile
+                    CriteriaList = HostApplication.ActFramework.Lookups.LoadLookupCriteria(afsQryFile)
+                End Using
                 HostApplication.UILookupManager.ShowAdvancedQuery(CriteriaList)
 
             Case Else

@@ -460,7 +460,7 @@ Partial Public Class usrNavigationGallanex
             ' The load error is only shown while the panel is visible. Otherwise the rule just
             ' yields no contacts.
             If Me.Visible Then
-                MessageBox.Show(cFilename + vbCrLf + vbCrLf + lle.Message.ToString + " : " + lle.InnerException.Message.ToString + vbCrLf + vbCrLf + "HINT: This lookup could be from another database.", AssemblyInfo.Description, MessageBoxButtons.OK)
+                MessageBox.Show(cFilename + vbCrLf + vbCrLf + lle.Message.ToString + " : " + If(lle.InnerException Is Nothing, "", lle.InnerException.Message.ToString) + vbCrLf + vbCrLf + "HINT: This lookup could be from another database.", AssemblyInfo.Description, MessageBoxButtons.OK)
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetContactListFromCriteria:LoadLookupException")

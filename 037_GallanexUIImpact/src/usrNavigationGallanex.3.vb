@@ -138,18 +138,18 @@ Partial Public Class usrNavigationGallanex
 
                 ' The criteria file name is the row key plus ".qry". A missing file makes
                 ' FileMode.Open throw.
-                Dim FS As New FileStream(CStr(Me.AppLookupFolder + aKey + ".qry"), FileMode.Open)
-                sCriteria = Me.HostApplication.ActFramework.Lookups.LoadLookupCriteria(FS)
-                FS.Close()
+                Using FS As New FileStream(CStr(Me.AppLookupFolder + aKey + ".qry"), FileMode.Open)
+                    sCriteria = Me.HostApplication.ActFramework.Lookups.LoadLookupCriteria(FS)
+                End Using
 
                 Me.HostApplication.UILookupManager.ShowAdvancedQuery(sCriteria)
 
 
             Case Is = "LOOKUP-!"
 
-                Dim FS As New FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Queries\" + aKey + ".qry", FileMode.Open)
-                sCriteria = Me.HostApplication.ActFramework.Lookups.LoadLookupCriteria(FS)
-                FS.Close()
+                Using FS As New FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Queries\" + aKey + ".qry", FileMode.Open)
+                    sCriteria = Me.HostApplication.ActFramework.Lookups.LoadLookupCriteria(FS)
+                End Using
 
                 Me.HostApplication.UILookupManager.ShowAdvancedQuery(sCriteria)
 

@@ -105,11 +105,10 @@ Partial Public Class usrNavigationGallanex
           oDSFilesLookupLists.Tables("Rules").Rows.Add(drRow)
         End If
       Next
-      For Each drOk As DataRow In oDSFilesLookupLists.Tables("Rules").Rows
+      For Each drOk As DataRow In oDSFilesLookupLists.Tables("Rules").Select()
         If Not File.Exists(appListLocation + "\" + drOk("Key") + ".LST") Then
-          ' Exit For is needed because removing from Rows while For Each walks it would throw.
+          ' Select() returns a copy of the rows, so removing from Rows while walking it is safe.
           oDSFilesLookupLists.Tables("Rules").Rows.Remove(drOk)
-          Exit For
         End If
       Next
     Catch ex As Exception
@@ -230,6 +229,7 @@ Partial Public Class usrNavigationGallanex
       oDSFilesCLPLookups.Tables("Rules").Clear()
       oDSFilesCLPLookups.ReadXml(TableName)
     Catch ex As Exception
+      LogError.Write(ex, "LookupLoad")
     End Try
   End Sub
 
@@ -421,10 +421,14 @@ Partial Public Class usrNavigationGallanex
       ' The message is shown only while the panel is visible, so refreshes run in the background
       ' stay silent.
       If Me.Visible = True Then
-        MessageBox.Show(cFilename + vbCrLf + vbCrLf + ex.Message.ToString + " : " + ex.InnerException.Message.ToString + vbCrLf + vbCrLf + "HINT: This lookup could be from another database.", AssemblyInfo.Description, MessageBoxButtons.OK)
+        MessageBox.Show(cFilename + vbCrLf + vbCrLf + ex.Message.ToString + " : " + If(ex.InnerException Is Nothing, "", ex.InnerException.Message.ToString) + vbCrLf + vbCrLf + "HINT: This lookup could be from another database.", AssemblyInfo.Description, MessageBoxButtons.OK)
       End If
     Catch ex As Exception
       LogError.Write(ex, "GetContactListFromCriteria:LoadLookupException")
+    Finally
+      If cFile IsNot Nothing Then
+        cFile.Close()
+      End If
     End Try
 
     Return cSavedContactList
