@@ -93,6 +93,8 @@ Public Class usrTabControlOpportunity
             pnlStartup.Visible = False
         Catch ex As Exception
             LogError.Write(ex, "UsrViewOpportunityList:AddUsrViewSubEntity")
+            pnlToolbar.Visible = False
+            pnlStartup.Visible = False
         End Try
     End Sub
 #End Region

@@ -89,6 +89,8 @@ Public Class usrTabControlTaskList
             pnlStartup.Visible = False
         Catch ex As Exception
             LogError.Write(ex, "usrTaskListTabControl.AddUsrViewSubEntity")
+            pnlToolbar.Visible = False
+            pnlStartup.Visible = False
         End Try
     End Sub
 

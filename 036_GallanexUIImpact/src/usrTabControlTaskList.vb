@@ -142,9 +142,11 @@ Public Class usrTabControlTaskList
             Me.pnlStartup.Visible = False
 
         Catch ex As Exception
-            ' On failure the panels stay visible and the Paint handler is already gone, so the
+            ' On failure the panels are hidden too. The Paint handler is already gone, so the
             ' load is not retried.
             LogError.Write(ex, "usrTaskListTabControl.AddUsrViewSubEntity")
+            Me.pnlToolbar.Visible = False
+            Me.pnlStartup.Visible = False
         End Try
     End Sub
 #End Region

@@ -150,9 +150,11 @@ Public Class usrTabControlGeneric
             Tabs.RaiseEventLoaded(usrViewGeneric, New CustomViewEventArgs(EntityName, EntityName))
 
         Catch ex As Exception
-            ' Errors are logged and not rethrown, so the banner and toolbar stay visible if the
-            ' build fails.
+            ' Errors are logged and not rethrown; the banner and toolbar are hidden as on
+            ' success.
             LogError.Write(ex, "usrEntityGridExControl.AddEntityGridExControl")
+            Me.pnlToolbar.Visible = False
+            Me.pnlStartup.Visible = False
         End Try
     End Sub
 End Class

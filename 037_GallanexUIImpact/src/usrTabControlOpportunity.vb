@@ -133,8 +133,8 @@ Public Class usrTabControlOpportunity
     End Sub
 
     Public Sub DisposeView()
-        ' Same rule as LoadPreferences: this fails before the first paint has created the list.
-        UsrViewOpportunityList.Dispose()
+        ' Before the first paint has created the list there is nothing to dispose.
+        If UsrViewOpportunityList IsNot Nothing Then UsrViewOpportunityList.Dispose()
     End Sub
     Private Sub AddUsrViewSubEntity()
         Try
@@ -155,12 +155,13 @@ Public Class usrTabControlOpportunity
             ' rebars leave.
             UsrViewOpportunityList.BringToFront()
 
-            ' The banners are hidden only on success; after an exception they stay visible,
-            ' because the Catch only logs.
+            ' The banners are hidden here on success; after an exception the Catch hides them.
             Me.pnlToolbar.Visible = False
             Me.pnlStartup.Visible = False
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "UsrViewOpportunityList:AddUsrViewSubEntity")
+            Me.pnlToolbar.Visible = False
+            Me.pnlStartup.Visible = False
         End Try
     End Sub
 

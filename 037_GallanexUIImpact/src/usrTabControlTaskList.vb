@@ -97,6 +97,8 @@ Public Class usrTabControlTaskList
         Catch ex As Exception
             ' Errors are logged and swallowed, so the tab stays without a view.
             Gallanex.Common.Utilities.LogError.Write(ex, "usrTaskListTabControl.AddUsrViewSubEntity")
+            Me.pnlToolbar.Visible = False
+            Me.pnlStartup.Visible = False
         End Try
     End Sub
 
