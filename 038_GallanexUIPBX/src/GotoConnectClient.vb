@@ -75,6 +75,7 @@ Public Class GotoConnectClient
     Private _refreshToken As String
     Private _tokenExpiryUtc As DateTime
     Private _disposed As Boolean
+    Private ReadOnly _ownsHttp As Boolean
 
     Public ReadOnly Property BaseUrl As String
 
@@ -115,7 +116,8 @@ Public Class GotoConnectClient
         _scopes = If(scopes Is Nothing, "", String.Join(" ", scopes))
 
         _http = If(sharedHttpClient, New HttpClient())
-        _http.Timeout = TimeSpan.FromSeconds(100)
+        _ownsHttp = sharedHttpClient Is Nothing
+        If _ownsHttp Then _http.Timeout = TimeSpan.FromSeconds(100)
     End Sub
 
     Public Sub SetKnownTokens(accessToken As String, Optional refreshToken As String = Nothing, Optional expiresAtUtc As DateTime? = Nothing)
@@ -334,10 +336,12 @@ Public Class GotoConnectClient
                         End If
                     End If
 
-                    ' A 401 is retried only on the first attempt, and it uses up that attempt. The
-                    ' token check acquires a new token only when the stored one is missing or past
+                    ' A 401 is retried only on the first attempt, and it uses up that attempt. When a
+                    ' refresh token is stored the token is treated as expired and renewed; otherwise
+                    ' the token check acquires a new token only when the stored one is missing or past
                     ' _tokenExpiryUtc. Any later 401 reaches the final Else and throws.
                     If resp.StatusCode = Net.HttpStatusCode.Unauthorized AndAlso attempt = 1 Then
+                        If Not String.IsNullOrWhiteSpace(_refreshToken) Then _tokenExpiryUtc = DateTime.MinValue
                         Await EnsureAccessTokenAsync(cancel).ConfigureAwait(False)
                         Continue Do
 
@@ -449,7 +453,7 @@ Public Class GotoConnectClient
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                _http.Dispose()
+                If _ownsHttp Then _http.Dispose()
             End If
             _disposed = True
         End If
