@@ -25,12 +25,13 @@ Public Module SimpleGotoAuth
         <JsonProperty("access_token")> Public Property AccessToken As String
         <JsonProperty("refresh_token")> Public Property RefreshToken As String
         <JsonProperty("expires_in")> Public Property ExpiresIn As Integer  ' seconds
+        Private ReadOnly _createdUtc As DateTime = DateTime.UtcNow
         <JsonIgnore> Public ReadOnly Property ExpiresAtUtc As DateTime
             Get
-                ' Zero or negative is treated as an hour. For example, 1800 gives now plus
-                ' 1740 seconds, counted from the time of reading.
+                ' Zero or negative is treated as an hour. For example, 1800 gives creation
+                ' time plus 1740 seconds, counted from when this object was created.
                 Dim secs As Integer = If(ExpiresIn <= 0, 3600, ExpiresIn)
-                Return DateTime.UtcNow.AddSeconds(secs - 60) ' 1-min early refresh window
+                Return _createdUtc.AddSeconds(secs - 60) ' 1-min early refresh window
             End Get
         End Property
     End Class
@@ -51,7 +52,8 @@ Public Module SimpleGotoAuth
             Throw New ArgumentException("clientId and clientSecret are required.")
         End If
 
-        Dim authUrl = $"{AuthorizeUrl}?response_type=code&client_id={Uri.EscapeDataString(clientId)}&redirect_uri={Uri.EscapeDataString(RedirectUri)}"
+        Dim state = Guid.NewGuid().ToString("N")
+        Dim authUrl = $"{AuthorizeUrl}?response_type=code&client_id={Uri.EscapeDataString(clientId)}&redirect_uri={Uri.EscapeDataString(RedirectUri)}&state={Uri.EscapeDataString(state)}"
         If Not String.IsNullOrWhiteSpace(scope) Then
             authUrl &= $"&scope={Uri.EscapeDataString(scope)}"
         End If
@@ -91,6 +93,7 @@ Public Module SimpleGotoAuth
                     stream.Write(buffer, 0, buffer.Length)
                 End Using
 
+                If Not String.Equals(ctx.Request.QueryString("state"), state, StringComparison.Ordinal) Then Throw New InvalidOperationException("State mismatch in redirect.")
                 If String.IsNullOrEmpty(code) Then Throw New InvalidOperationException("Authorization code missing in redirect.")
 
                 Using client As New HttpClient()
