@@ -560,7 +560,7 @@ Public Class ThreeCxClient
             End If
 
             caller = NormalizeDialable(caller)
-            calledDid = NormalizeDialable(If(calledDid, dn))
+            calledDid = NormalizeDialable(If(calledDid.Length > 0, calledDid, dn))
 
             Dim direction = InferDirection(p)
 
@@ -795,12 +795,16 @@ Public Class ThreeCxClient
 
     Private Async Function GetAccessTokenStrictAsync(baseUrl As String, clientId As String, clientSecret As String) As Task(Of AccessTokenResult)
         Dim forbidden = False
+        Dim unauthorizedText As String = Nothing
         Dim lastBody As String = Nothing
         Dim lastStatus As Integer = 0
 
         ' Base candidates: as given, plus the default management port
-        Dim baseUrls As New List(Of String) From {baseUrl.TrimEnd("/"c)}
-        Dim uri = New Uri(If(baseUrl.EndsWith("/"), baseUrl.Substring(0, baseUrl.Length - 1), baseUrl))
+        Dim httpBaseUrl = baseUrl.TrimEnd("/"c)
+        Dim givenUri = New Uri(httpBaseUrl, UriKind.Absolute)
+        If givenUri.Scheme.StartsWith("ws", StringComparison.OrdinalIgnoreCase) Then httpBaseUrl = NormalizeBaseForHttp(httpBaseUrl) & givenUri.AbsolutePath.TrimEnd("/"c)
+        Dim baseUrls As New List(Of String) From {httpBaseUrl}
+        Dim uri = New Uri(httpBaseUrl)
         If uri.IsDefaultPort Then baseUrls.Add($"{uri.Scheme}://{uri.Host}:5001")
 
         ' Key = token URL, Value = credential mode
@@ -871,12 +875,11 @@ Public Class ThreeCxClient
                     Dim status = CInt(response.StatusCode)
                     Dim errorText = If(String.IsNullOrEmpty(body), "<empty>", body)
                     ' The throw below is caught by this attempt's own Catch, so later candidates
-                    ' are still tried. After the loop the lockout flag reports the 401.
+                    ' are still tried. After the loop a recorded 401 sets the lockout flag.
                     If status = 401 Then
-                        ' Bad credentials: lock out to avoid being blacklisted
-                        _fatalAuth401 = True
+                        ' Bad credentials: remembered, and locked out after the loop if nothing succeeds
                         _consecutive401 += 1
-                        RaiseEvent AuthorizationFailed(401, errorText)
+                        unauthorizedText = errorText
                         Throw New Exception($"Token failed 401: {errorText}")
                     End If
                     ' A 403 is remembered separately. Any other failing status takes precedence in
@@ -896,7 +899,11 @@ Public Class ThreeCxClient
             End Using
         Next
 
-        If _fatalAuth401 Then Throw New Exception("Token failed 401 previously.")
+        If unauthorizedText IsNot Nothing Then
+            _fatalAuth401 = True
+            RaiseEvent AuthorizationFailed(401, unauthorizedText)
+            Throw New Exception("Token failed 401 previously.")
+        End If
         If forbidden AndAlso lastStatus = 0 Then
             Throw New Exception("Token failed 403 (Forbidden). Check app role / IP allowlist.")
         End If
@@ -938,6 +945,7 @@ Public Class ThreeCxClient
                 Async Sub(timerState As Object)
                     Try
                         Await EnsureFreshTokenAsync(force:=False).ConfigureAwait(False)
+                        ScheduleNextRefresh(backoffSeconds:=0)
                     Catch
                     End Try
                 End Sub, Nothing, ms, Timeout.Infinite)
@@ -1032,6 +1040,7 @@ Public Class ThreeCxClient
                     ' The buffer is 8 KiB. Longer messages arrive over several receives and are
                     ' appended before processing.
                     Dim buffer(8191) As Byte
+                    Dim charBuffer(System.Text.Encoding.UTF8.GetMaxCharCount(buffer.Length) - 1) As Char
                     Dim segment As New ArraySegment(Of Byte)(buffer)
 
                     ' ReceiveAsync blocks until data arrives. The 45-second ping check runs only
@@ -1050,6 +1059,7 @@ Public Class ThreeCxClient
 
                         ' --- Receive one WS message (may be multiple frames) ---
                         Dim messageBuilder As New System.Text.StringBuilder()
+                        Dim utf8Decoder = System.Text.Encoding.UTF8.GetDecoder()
                         Dim receiveResult As WebSocketReceiveResult
                         Do
                             receiveResult = Await socket.ReceiveAsync(segment, cancelToken).ConfigureAwait(False)
@@ -1060,7 +1070,8 @@ Public Class ThreeCxClient
                                 Exit Do
                             End If
                             If receiveResult.MessageType = WebSocketMessageType.Text AndAlso receiveResult.Count > 0 Then
-                                messageBuilder.Append(System.Text.Encoding.UTF8.GetString(buffer, 0, receiveResult.Count))
+                                Dim charCount = utf8Decoder.GetChars(buffer, 0, receiveResult.Count, charBuffer, 0, receiveResult.EndOfMessage)
+                                messageBuilder.Append(charBuffer, 0, charCount)
                                 ' any meaningful frame keeps us “alive” for backoff logic
                                 _lastAuthOkUtc = DateTime.UtcNow
                                 _consecutive401 = 0
