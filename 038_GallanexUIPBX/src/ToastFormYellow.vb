@@ -260,7 +260,7 @@ Public Class ToastFormYellow
 
     End Sub
     Private Sub mouseleave(sender As Object, e As EventArgs) Handles lblBody.MouseLeave, lblTitle.MouseLeave, MyBase.MouseLeave
-        If lifeTimer IsNot Nothing Then
+        If lifeTimer IsNot Nothing AndAlso Not fadeOutTimer.Enabled AndAlso Not Me.IsDisposed Then
             lifeTimer.Start()
         End If
     End Sub
@@ -311,7 +311,7 @@ Public Class ToastFormYellow
 
     Private Sub picGoTo_Click(sender As Object, e As EventArgs) Handles btnGoTo.Click
         Try
-            Dim Cnt = cContactList.Count
+            Dim Cnt As Integer = If(cContactList Is Nothing, 0, cContactList.Count)
             ' One match jumps to it. Several matches open the list view filtered to them.
             Select Case Cnt
                 Case 0
@@ -346,7 +346,7 @@ Public Class ToastFormYellow
 
             End Select
 
-            UpdateButtons()
+            If Cnt > 0 Then UpdateButtons()
         Catch ex As Exception
             MessageBox.Show("Error going to contact: " & ex.Message, "I-Calendar", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
