@@ -34,7 +34,7 @@ Public Class ToastManager
         ' A toast whose call has the same ParticipantId is already showing, so no second one
         ' is made. Toasts without call info never match.
         For Each tst In stack
-            If (tst.info IsNot Nothing) Then
+            If (tst.info IsNot Nothing AndAlso info IsNot Nothing) Then
                 If tst.info.ParticipantId = info.ParticipantId Then
                     Exit Sub
                 End If
