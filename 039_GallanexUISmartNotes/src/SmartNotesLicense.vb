@@ -985,8 +985,11 @@ Public Class SmartNotesLicense
                                     Dim QueryFileStream As System.IO.FileStream = New System.IO.FileStream(fileInfo.FullName, System.IO.FileMode.Open)
                                     Dim LookupCriteria As Act.Framework.Lookups.Criteria()
 
-                                    LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
-                                    QueryFileStream.Close()
+                                    Try
+                                        LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
+                                    Finally
+                                        QueryFileStream.Close()
+                                    End Try
 
                                     Dim ContactLookup As Act.Framework.Lookups.ContactLookup
                                     ContactLookup = HostFramework.Lookups.LookupContactsReplace(LookupCriteria, True, True)
@@ -1134,8 +1137,11 @@ Public Class SmartNotesLicense
                                     Dim QueryFileStream As System.IO.FileStream = New System.IO.FileStream(fileInfo.FullName, System.IO.FileMode.Open)
                                     Dim LookupCriteria As Act.Framework.Lookups.Criteria()
 
-                                    LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
-                                    QueryFileStream.Close()
+                                    Try
+                                        LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
+                                    Finally
+                                        QueryFileStream.Close()
+                                    End Try
 
                                     Dim CompanyLookup As Act.Framework.Lookups.CompanyLookup
                                     CompanyLookup = HostFramework.Lookups.LookupCompaniesReplace(LookupCriteria)
@@ -1278,8 +1284,11 @@ Public Class SmartNotesLicense
                                     Dim QueryFileStream As System.IO.FileStream = New System.IO.FileStream(fileInfo.FullName, System.IO.FileMode.Open)
                                     Dim LookupCriteria As Act.Framework.Lookups.Criteria()
 
-                                    LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
-                                    QueryFileStream.Close()
+                                    Try
+                                        LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
+                                    Finally
+                                        QueryFileStream.Close()
+                                    End Try
 
                                     Dim GroupLookup As Act.Framework.Lookups.GroupLookup
                                     GroupLookup = HostFramework.Lookups.LookupGroupsReplace(LookupCriteria)
@@ -1360,6 +1369,7 @@ Public Class SmartNotesLicense
         Try
 
             If Not EntityManagerSmartNotes Is Nothing Then
+                EntityListSmartNotes = CustomSubEntity.GetEntityList(EntityManagerSmartNotes, CurrentOpportunity, Nothing, Nothing)
                 If Not EntityListSmartNotes Is Nothing Then
 
 
@@ -1424,8 +1434,11 @@ Public Class SmartNotesLicense
                                     Dim QueryFileStream As System.IO.FileStream = New System.IO.FileStream(fileInfo.FullName, System.IO.FileMode.Open)
                                     Dim LookupCriteria As Act.Framework.Lookups.Criteria()
 
-                                    LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
-                                    QueryFileStream.Close()
+                                    Try
+                                        LookupCriteria = HostFramework.Lookups.LoadLookupCriteria(QueryFileStream)
+                                    Finally
+                                        QueryFileStream.Close()
+                                    End Try
 
                                     Dim OpportunityLookup As Act.Framework.Lookups.OpportunityLookup
                                     OpportunityLookup = HostFramework.Lookups.LookupOpportunitiesReplace(LookupCriteria)
@@ -1502,7 +1515,7 @@ Public Class SmartNotesLicense
             If Convert.ToInt32(row("Top")) > 0 And Convert.ToInt32(row("Left")) > 0 And Convert.ToInt32(row("Width")) > 0 And Convert.ToInt32(row("Height")) > 0 Then
                 ' Reached only when Top, Left, Width and Height are all positive. A zero in any of
                 ' them gives a cascaded default placement instead.
-                CreateChildForm.SetBounds(Convert.ToInt32(row("Top")), Convert.ToInt32(row("Left")), Convert.ToInt32(row("Width")), Convert.ToInt32(row("Height")))
+                CreateChildForm.SetBounds(Convert.ToInt32(row("Left")), Convert.ToInt32(row("Top")), Convert.ToInt32(row("Width")), Convert.ToInt32(row("Height")))
 
                 ' Lower bounds of 30 by 60 keep a stored tiny size from producing an unusable
                 ' note.
@@ -1850,7 +1863,7 @@ Public Class SmartNotesLicense
                 Case "Next Week".ToUpper 'vbipNextWeek
                     'where date >= start of next week and end of next week
 
-                    GetFilterEndDate = Date.Today.AddDays(0 - Date.Today.DayOfWeek).AddDays(7)
+                    GetFilterEndDate = Date.Today.AddDays(0 - Date.Today.DayOfWeek).AddDays(14)
 
                     Exit Function
 

@@ -631,8 +631,12 @@ Public Class SmartNotesLicense
                                 If FilterString.ToUpper.Contains(";" + oFileInfo.Name.ToUpper) Then
                                     Dim FILE_NAME As String = oFileInfo.FullName
                                     Dim fs As New System.IO.FileStream(FILE_NAME, System.IO.FileMode.Open)
-                                    Dim criteria() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                                    fs.Close()
+                                    Dim criteria() As Act.Framework.Lookups.Criteria
+                                    Try
+                                        criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                                    Finally
+                                        fs.Close()
+                                    End Try
                                     Dim CtcList As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(criteria, True, True)
                                     If CtcList.GetContacts(Nothing).Contains(HostApplication.ApplicationState.CurrentContact) Then
                                         'This meets our condition for displaying a Smart Note
@@ -726,8 +730,12 @@ Public Class SmartNotesLicense
                                 If FilterString.ToUpper.Contains(";" + oFileInfo.Name.ToUpper) Then
                                     Dim FILE_NAME As String = oFileInfo.FullName
                                     Dim fs As New IO.FileStream(FILE_NAME, IO.FileMode.Open)
-                                    Dim criteria() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                                    fs.Close()
+                                    Dim criteria() As Act.Framework.Lookups.Criteria
+                                    Try
+                                        criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                                    Finally
+                                        fs.Close()
+                                    End Try
                                     Dim CoList As Act.Framework.Lookups.CompanyLookup = HostFramework.Lookups.LookupCompaniesReplace(criteria)
                                     If CoList.GetCompanies(Nothing).Contains(HostApplication.ApplicationState.CurrentCompany) Then
                                         'This meets our condition for displaying a Smart Note
@@ -821,8 +829,12 @@ Public Class SmartNotesLicense
                                 If FilterString.ToUpper.Contains(";" + oFileInfo.Name.ToUpper) Then
                                     Dim FILE_NAME As String = oFileInfo.FullName
                                     Dim fs As New System.IO.FileStream(FILE_NAME, System.IO.FileMode.Open)
-                                    Dim criteria() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                                    fs.Close()
+                                    Dim criteria() As Act.Framework.Lookups.Criteria
+                                    Try
+                                        criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                                    Finally
+                                        fs.Close()
+                                    End Try
                                     Dim GroupList As Act.Framework.Lookups.GroupLookup = HostFramework.Lookups.LookupGroupsReplace(criteria)
                                     If GroupList.GetGroups(Nothing).Contains(HostApplication.ApplicationState.CurrentGroup) Then
                                         'This meets our condition for displaying a Smart Note
@@ -878,6 +890,7 @@ Public Class SmartNotesLicense
     Private Sub ShowOpportunityManualNotes(ByVal CurrentOpportunity As Opportunity)
         Try
             If EntityManagerSmartNotes IsNot Nothing Then
+                EntityListSmartNotes = CustomSubEntity.GetEntityList(EntityManagerSmartNotes, CurrentOpportunity, Nothing, Nothing)
                 For Each CustomEntity As CustomSubEntityGallanex In EntityListSmartNotes
                     If FieldCompleted.GetValue(CustomEntity) = False Then
                         If CurrentNotesOpenIDs.Contains(CustomEntity.ID) = False Then
@@ -914,8 +927,12 @@ Public Class SmartNotesLicense
                                 If FilterString.ToUpper.Contains(";" + oFileInfo.Name.ToUpper) Then
                                     Dim FILE_NAME As String = oFileInfo.FullName
                                     Dim fs As New IO.FileStream(FILE_NAME, IO.FileMode.Open)
-                                    Dim criteria() As Act.Framework.Lookups.Criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                                    fs.Close()
+                                    Dim criteria() As Act.Framework.Lookups.Criteria
+                                    Try
+                                        criteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                                    Finally
+                                        fs.Close()
+                                    End Try
                                     Dim OppList As Act.Framework.Lookups.OpportunityLookup = HostFramework.Lookups.LookupOpportunitiesReplace(criteria)
                                     If OppList.GetOpportunities(Nothing).Contains(HostApplication.ApplicationState.CurrentOpportunity) Then
                                         'This meets our condition for displaying a Smart Note
@@ -956,7 +973,7 @@ Public Class SmartNotesLicense
             Dim SmartNote As New frmBaseNote(row("Secondstillfade"), PreferencesSNFA)
             SmartNote.NoteRTF = rtfText
             If Convert.ToInt32(row("Top")) > 0 And Convert.ToInt32(row("Left")) > 0 And Convert.ToInt32(row("Width")) > 0 And Convert.ToInt32(row("Height")) > 0 Then
-                SmartNote.SetBounds(Convert.ToInt32(row("Top")), Convert.ToInt32(row("Left")), Convert.ToInt32(row("Width")), Convert.ToInt32(row("Height")))
+                SmartNote.SetBounds(Convert.ToInt32(row("Left")), Convert.ToInt32(row("Top")), Convert.ToInt32(row("Width")), Convert.ToInt32(row("Height")))
                 If SmartNote.Width < 30 Then SmartNote.Width = 30
                 If SmartNote.Height < 60 Then SmartNote.Height = 60
                 CurrentUserPositionedForms.Add(SmartNote)
@@ -1072,7 +1089,7 @@ Public Class SmartNotesLicense
                         Case "Current Month".ToUpper
                             GetFilterEndDate = New DateTime(System.DateTime.Now.Year, System.DateTime.Now.Month, 1).AddMonths(1)
                         Case "Next Week".ToUpper
-                            GetFilterEndDate = Date.Today.AddDays(0 - Date.Today.DayOfWeek).AddDays(7)
+                            GetFilterEndDate = Date.Today.AddDays(0 - Date.Today.DayOfWeek).AddDays(14)
                         Case "Next Month".ToUpper
                             GetFilterEndDate = New DateTime(System.DateTime.Now.Year, System.DateTime.Now.Month, 1).AddMonths(2).AddSeconds(-1)
                         Case Else
