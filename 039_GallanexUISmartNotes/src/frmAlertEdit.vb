@@ -291,6 +291,29 @@ Public Class frmAlertEdit
    Private Sub SaveSmartRuleTable()
 
       Try
+         ' Write the control values and the ticked queries back to the alert.
+         Me.Appointment.StartTime = Me.GetCompleteStartDate()
+         Me.Appointment.Duration = New TimeSpan(0, 5, 0)
+         Dim QueryExtension As String = ".qry"
+         If Me.cboApplyEntity.SelectedItem IsNot Nothing Then
+            Select Case Me.cboApplyEntity.SelectedItem.ToString.ToUpper
+               Case "COMPANIES"
+                  QueryExtension = ".cry"
+               Case "GROUPS"
+                  QueryExtension = ".gry"
+               Case "OPPORTUNITIES"
+                  QueryExtension = ".ory"
+            End Select
+         End If
+         Dim SelectedQueries As String = ""
+         For Each QueryName As Object In Me.lstQueriesContacts.CheckedItems
+            SelectedQueries = SelectedQueries & QueryName.ToString & QueryExtension & ";"
+         Next
+         Me.Appointment.Tag = SelectedQueries
+         If Not Me.Schedule.Appointments.Contains(Me.Appointment) Then
+            Me.Schedule.Appointments.Add(Me.Appointment)
+         End If
+
          ' Saves the whole schedule, not just this appointment. uiBtnSave has DialogResult OK, so
          ' the form closes even if saving fails; the failure is only logged.
          PreferencesSmartNotes.SaveRulesEmail(Me.Schedule)
@@ -340,7 +363,7 @@ Public Class frmAlertEdit
                ' A query is checked when Appointment.Tag contains its full file name with
                ' extension, followed by ";", compared in upper case. For example, a Tag of
                ' "Leads.qry;Old.qry;" checks "Leads" and "Old".
-               Me.lstQueriesContacts.Items.Add(info.Name.Substring(0, info.Name.Length - 4), (Appointment.Tag.ToString.ToUpper.Contains(info.Name.Substring(0, info.Name.Length).ToUpper & ";")))
+               Me.lstQueriesContacts.Items.Add(info.Name.Substring(0, info.Name.Length - 4), ((";" & Appointment.Tag.ToString.ToUpper).Contains(";" & info.Name.Substring(0, info.Name.Length).ToUpper & ";")))
             End If
          Next
 
@@ -395,29 +418,34 @@ Public Class frmAlertEdit
                Case "CONTACTS"
                   ' The extensions here must match the filters in RefreshQueryListAll. The file is
                   ' closed before the query window opens.
-                  Dim File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
-                  Dim Criteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(File)
-                  File.Close()
+                  Dim Criteria As Act.Framework.Lookups.Criteria()
+                  Using File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
+                     Criteria = HostFramework.Lookups.LoadLookupCriteria(File)
+                  End Using
                   HostApplication.UILookupManager.ShowAdvancedQuery(Criteria)
                Case "COMPANIES"
-                  Dim File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".cry", FileMode.Open)
-                  Dim Criteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(File)
-                  File.Close()
+                  Dim Criteria As Act.Framework.Lookups.Criteria()
+                  Using File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".cry", FileMode.Open)
+                     Criteria = HostFramework.Lookups.LoadLookupCriteria(File)
+                  End Using
                   HostApplication.UILookupManager.ShowAdvancedCompanyQuery(Criteria)
                Case "GROUPS"
-                  Dim File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".gry", FileMode.Open)
-                  Dim Criteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(File)
-                  File.Close()
+                  Dim Criteria As Act.Framework.Lookups.Criteria()
+                  Using File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".gry", FileMode.Open)
+                     Criteria = HostFramework.Lookups.LoadLookupCriteria(File)
+                  End Using
                   HostApplication.UILookupManager.ShowAdvancedGroupQuery(Criteria)
                Case "OPPORTUNITIES"
-                  Dim File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".ory", FileMode.Open)
-                  Dim Criteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(File)
-                  File.Close()
+                  Dim Criteria As Act.Framework.Lookups.Criteria()
+                  Using File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".ory", FileMode.Open)
+                     Criteria = HostFramework.Lookups.LoadLookupCriteria(File)
+                  End Using
                   HostApplication.UILookupManager.ShowAdvancedOpportunityQuery(Criteria)
                Case Else
-                  Dim File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
-                  Dim Criteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(File)
-                  File.Close()
+                  Dim Criteria As Act.Framework.Lookups.Criteria()
+                  Using File As New FileStream(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\" & Me.lstQueriesContacts.SelectedItem.ToString & ".qry", FileMode.Open)
+                     Criteria = HostFramework.Lookups.LoadLookupCriteria(File)
+                  End Using
                   HostApplication.UILookupManager.ShowAdvancedQuery(Criteria)
             End Select
          Else
@@ -491,6 +519,7 @@ Public Class frmAlertEdit
             ' using this method, the start time etc., of the given occurrence 
             ' are adjusted accordingly to the recurrence pattern.
             Appointment = Appointment.MasterAppointment
+            Me.lblRecurrenceInfo.Text = Me.GetRecurrenceInfoText
 
          Else
 
