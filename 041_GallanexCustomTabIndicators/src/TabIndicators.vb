@@ -44,6 +44,7 @@ Public Class TabIndicators
 
     Friend Preferences As Gallanex.Common.Classes.Preferences_Custom
     Friend Shared AssemblyInfo As New AssemblyInfoEx
+    Private MenuIcon As Icon
 
     ''' <summary>
     ''' Replaced in AfterLogon. Until then, and whenever AfterLogon stops early, this value
@@ -168,7 +169,12 @@ Public Class TabIndicators
 
 
             'Add the menu item for Tab Indicators
-            AddMenuItem(Gallanex_URN_ViewName, "Tab Indicators by Gallanex...", AddressOf OpenAbout, HostApplication, 0, True, Drawing.Icon.FromHandle(GetEmbeddedBitmapTransparent("GreenCircle_ON.bmp").GetHicon))
+            If MenuIcon Is Nothing Then
+                Using bmpMenu As Bitmap = GetEmbeddedBitmapTransparent("GreenCircle_ON.bmp")
+                    MenuIcon = Drawing.Icon.FromHandle(bmpMenu.GetHicon)
+                End Using
+            End If
+            AddMenuItem(Gallanex_URN_ViewName, "Tab Indicators by Gallanex...", AddressOf OpenAbout, HostApplication, 0, True, MenuIcon)
 
             ProductSKU = GallanexEnumorators.GetProductSKU(GallanexEnumorators.PluginMode.Custom)
             ProductName = GallanexEnumorators.GetProductName(GallanexEnumorators.PluginMode.Custom)
@@ -1196,9 +1202,9 @@ Public Class TabIndicators
                                             Select Case intCountType
                                                 Case 0 ' Contact queries
                                                     strQRY = "*.QRY"
-                                                Case 3 ' Group queries
+                                                Case 3 ' Company queries
                                                     strQRY = "*.CRY"
-                                                Case 4 ' Attachment queries
+                                                Case 4 ' Group queries
                                                     strQRY = "*.GRY"
                                                 Case 2 ' Opportunity queries
                                                     strQRY = "*.ORY"
@@ -1218,9 +1224,10 @@ Public Class TabIndicators
                                             For Each XMLFile As FileInfo In XMLfiles
                                                 'Load the criteria
                                                 If QryFilenames.ToUpper.Contains(";" & XMLFile.Name.ToUpper) Then
-                                                    Dim fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
-                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(fileStream)
-                                                    fileStream.Close()
+                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria()
+                                                    Using fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
+                                                        lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fileStream)
+                                                    End Using
                                                     Dim lookupContact As Act.Framework.Lookups.ContactLookup = HostFramework.Lookups.LookupContactsReplace(lookupCriteria, True, True)
                                                     ' The tab is ON only if the current contact is among
                                                     ' the query's results. A query that returns nothing
@@ -1458,15 +1465,15 @@ Public Class TabIndicators
                                     If GetCheckTabStatus(dtTabsTableCompanies, CurrentTab.Name, CurrentTab.Text) = True Then
                                         Dim containsCompany As Integer = 0
                                         Try
-                                            Dim intCountType As String = 0
+                                            Dim intCountType As String = 3
                                             Dim CriteriaScope As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\")
                                             Dim strQRY As String = "*.QRY"
                                             Select Case intCountType
                                                 Case 0 ' Contact queries
                                                     strQRY = "*.QRY"
-                                                Case 3 ' Group queries
+                                                Case 3 ' Company queries
                                                     strQRY = "*.CRY"
-                                                Case 4 ' Attachment queries
+                                                Case 4 ' Group queries
                                                     strQRY = "*.GRY"
                                                 Case 2 ' Opportunity queries
                                                     strQRY = "*.ORY"
@@ -1478,9 +1485,10 @@ Public Class TabIndicators
                                             For Each XMLFile As FileInfo In XMLfiles
                                                 'Load the criteria
                                                 If QryFilenames.ToUpper.Contains(";" & XMLFile.Name.ToUpper) Then
-                                                    Dim fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
-                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(fileStream)
-                                                    fileStream.Close()
+                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria()
+                                                    Using fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
+                                                        lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fileStream)
+                                                    End Using
                                                     Dim lookupCompany As Act.Framework.Lookups.CompanyLookup = HostFramework.Lookups.LookupCompaniesReplace(lookupCriteria)
                                                     If lookupCompany.GetCompanies(Nothing).Contains(HostApplication.ApplicationState.CurrentCompany) Then
                                                         'allow the tab
@@ -1719,15 +1727,15 @@ Public Class TabIndicators
                                     If GetCheckTabStatus(dtTabsTableGroups, CurrentTab.Name, CurrentTab.Text) = True Then
                                         Dim containsContact As Integer = 0
                                         Try
-                                            Dim intCountType As String = 0
+                                            Dim intCountType As String = 4
                                             Dim CriteriaScope As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\")
                                             Dim strQRY As String = "*.QRY"
                                             Select Case intCountType
                                                 Case 0 ' Contact queries
                                                     strQRY = "*.QRY"
-                                                Case 3 ' Group queries
+                                                Case 3 ' Company queries
                                                     strQRY = "*.CRY"
-                                                Case 4 ' Attachment queries
+                                                Case 4 ' Group queries
                                                     strQRY = "*.GRY"
                                                 Case 2 ' Opportunity queries
                                                     strQRY = "*.ORY"
@@ -1739,9 +1747,10 @@ Public Class TabIndicators
                                             For Each XMLFile As FileInfo In XMLfiles
                                                 'Load the criteria
                                                 If QryFilenames.ToUpper.Contains(";" & XMLFile.Name.ToUpper) Then
-                                                    Dim fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
-                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(fileStream)
-                                                    fileStream.Close()
+                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria()
+                                                    Using fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
+                                                        lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fileStream)
+                                                    End Using
                                                     Dim lookupGroup As Act.Framework.Lookups.GroupLookup = HostFramework.Lookups.LookupGroupsReplace(lookupCriteria)
                                                     If lookupGroup.GetGroups(Nothing).Contains(HostApplication.ApplicationState.CurrentGroup) Then
                                                         'allow the tab
@@ -1954,15 +1963,15 @@ Public Class TabIndicators
                                     If GetCheckTabStatus(dtTabsTableOpportunities, CurrentTab.Name, CurrentTab.Text) = True Then
                                         Dim containsOpportunity As Integer = 0
                                         Try
-                                            Dim intCountType As String = 0
+                                            Dim intCountType As String = 2
                                             Dim CriteriaScope As New DirectoryInfo(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Queries\")
                                             Dim strQRY As String = "*.QRY"
                                             Select Case intCountType
                                                 Case 0 ' Contact queries
                                                     strQRY = "*.QRY"
-                                                Case 3 ' Group queries
+                                                Case 3 ' Company queries
                                                     strQRY = "*.CRY"
-                                                Case 4 ' Attachment queries
+                                                Case 4 ' Group queries
                                                     strQRY = "*.GRY"
                                                 Case 2 ' Opportunity queries
                                                     strQRY = "*.ORY"
@@ -1974,9 +1983,10 @@ Public Class TabIndicators
                                             For Each XMLFile As FileInfo In XMLfiles
                                                 'Load the criteria
                                                 If QryFilenames.ToUpper.Contains(";" & XMLFile.Name.ToUpper) Then
-                                                    Dim fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
-                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria() = HostFramework.Lookups.LoadLookupCriteria(fileStream)
-                                                    fileStream.Close()
+                                                    Dim lookupCriteria As Act.Framework.Lookups.Criteria()
+                                                    Using fileStream As New FileStream(XMLFile.FullName, FileMode.Open)
+                                                        lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fileStream)
+                                                    End Using
                                                     Dim lookupOpportunity As Act.Framework.Lookups.OpportunityLookup = HostFramework.Lookups.LookupOpportunitiesReplace(lookupCriteria)
                                                     If lookupOpportunity.GetOpportunities(Nothing).Contains(HostApplication.ApplicationState.CurrentOpportunity) Then
                                                         'allow the tab
