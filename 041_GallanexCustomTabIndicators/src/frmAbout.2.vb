@@ -375,7 +375,7 @@ Partial Public NotInheritable Class frmAbout
 
                             Case Else
                                 radCountAllGenericContacts.Text = "Count all records."
-                                lblExampleContacts.Text = "Example: 'Histories (15)'"
+                                lblExampleContacts.Text = "Example: 'Documents (3)'"
                         End Select
 
 

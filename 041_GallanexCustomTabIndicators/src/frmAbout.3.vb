@@ -115,7 +115,7 @@ Partial Public NotInheritable Class frmAbout
                             lblExampleCompanies.Text = "Example: 'Groups/Companies (1/3)'"
                         Case Else
                             radCountAllGenericCompanies.Text = "Count all records."
-                            lblExampleCompanies.Text = "Example: 'Histories (15)'"
+                            lblExampleCompanies.Text = "Example: 'Documents (3)'"
                     End Select
 
                 Case Else
@@ -247,7 +247,7 @@ Partial Public NotInheritable Class frmAbout
                             lblExampleGroups.Text = "Example: 'Groups/Companies (1/3)'"
                         Case Else
                             radCountAllGenericGroups.Text = "Count all records."
-                            lblExampleGroups.Text = "Example: 'Histories (15)'"
+                            lblExampleGroups.Text = "Example: 'Documents (3)'"
                     End Select
 
                 Case Else
