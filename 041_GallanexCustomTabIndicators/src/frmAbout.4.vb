@@ -223,6 +223,10 @@ Partial Public NotInheritable Class frmAbout
                         ' are off here, so unchecking does not run this method again.
                         Me.UiChkSharedPreferences.Checked = False
                         Preferences.SharedPreferences = False
+                        CanSave = True
+                        btnApply.Enabled = True
+                        lblPrilagesWarning.Visible = False
+                        Me.txtPreferenceFolderPaths.Text = Preferences.PreferenceFolder
                         ''then load the xml file for the user from the personal preferences folder.
                         Me.odtTabsTableContacts.ReadXml(Preferences.PreferenceFolder & "\TabSettings.xml")
                         Me.odtTabsTableCompanies.ReadXml(Preferences.PreferenceFolder & "\TabSettingsCompany.xml")
@@ -266,6 +270,8 @@ Partial Public NotInheritable Class frmAbout
 
         Catch ex As Exception
             LogError.Write(ex, "UiChkSharedPreferences_CheckedChanged")
+        Finally
+            AddHandlers()
         End Try
     End Sub
 
@@ -364,11 +370,11 @@ Partial Public NotInheritable Class frmAbout
                 Dim t As FileInfo
                 For Each t In .GetFiles("*.QRY")
                     ' Item text is the file name minus its four-character extension. The item is
-                    ' checked when QryFilenames holds the full name plus ";", compared without
-                    ' regard to case. Example: "Hot Leads.qry" shows as "Hot Leads" and is checked
-                    ' if QryFilenames contains "HOT LEADS.QRY;". If no contact row is current, the
+                    ' checked when QryFilenames holds the full name as a whole entry ending in ";",
+                    ' compared without regard to case. Example: "Hot Leads.qry" shows as "Hot Leads"
+                    ' and is checked if QryFilenames holds "HOT LEADS.QRY;". If no contact row is current, the
                     ' first file raises an error, which is logged, and the list stays empty.
-                    lstQueriesContacts.Items.Add(t.Name.Substring(0, t.Name.Length - 4), CurrentDataRowContact.Item("QryFilenames").ToString.ToUpper.Contains(t.Name.Substring(0, t.Name.Length).ToUpper & ";"))
+                    lstQueriesContacts.Items.Add(t.Name.Substring(0, t.Name.Length - 4), (";" & CurrentDataRowContact.Item("QryFilenames").ToString.ToUpper).Contains(";" & t.Name.Substring(0, t.Name.Length).ToUpper & ";"))
                 Next
             End With
         Catch ex As Exception
@@ -386,7 +392,7 @@ Partial Public NotInheritable Class frmAbout
                 ' Company queries use the .CRY extension, which is also four characters, so the
                 ' same strip and the same semicolon-terminated match apply.
                 For Each t In .GetFiles("*.CRY")
-                    lstQueriesCompanies.Items.Add(t.Name.Substring(0, t.Name.Length - 4), CurrentDataRowCompany.Item("QryFilenames").ToString.ToUpper.Contains(t.Name.Substring(0, t.Name.Length).ToUpper & ";"))
+                    lstQueriesCompanies.Items.Add(t.Name.Substring(0, t.Name.Length - 4), (";" & CurrentDataRowCompany.Item("QryFilenames").ToString.ToUpper).Contains(";" & t.Name.Substring(0, t.Name.Length).ToUpper & ";"))
                 Next
             End With
         Catch ex As Exception
