@@ -25,9 +25,9 @@ Partial Public NotInheritable Class frmAbout
             For Each fi In di.GetFiles("*.GRY")
                 ' The item text drops the last four characters, the dot and the three-letter
                 ' extension, so "Hot.GRY" shows as "Hot". The item starts checked when
-                ' QryFilenames contains the full file name followed by ";", compared in upper
+                ' QryFilenames holds the full file name as a whole entry ending in ";", compared in upper
                 ' case. A stored value of "HOT.GRY;COLD.GRY;" checks both "Hot" and "Cold".
-                lstQueriesGroups.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), CBool(CStr(CurrentDataRowGroup("QryFilenames").ToString.ToUpper).Contains(fi.Name.Substring(0, fi.Name.Length).ToUpper & ";")))
+                lstQueriesGroups.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), CBool((";" & CStr(CurrentDataRowGroup("QryFilenames").ToString.ToUpper)).Contains(";" & fi.Name.Substring(0, fi.Name.Length).ToUpper & ";")))
             Next fi
         Catch ex As Exception
             LogError.Write(ex, "RefreshQueryListGroups")
@@ -46,8 +46,8 @@ Partial Public NotInheritable Class frmAbout
 
             For Each fi In di.GetFiles("*.ORY")
                 ' Same rule as the group list: "Deals.ORY" shows as "Deals" and is checked only if
-                ' QryFilenames contains "DEALS.ORY;", ignoring case.
-                lstQueriesOpportunities.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), CBool(CStr(CurrentDataRowOpportunity("QryFilenames").ToString.ToUpper).Contains(fi.Name.Substring(0, fi.Name.Length).ToUpper & ";")))
+                ' QryFilenames holds the whole entry "DEALS.ORY;", ignoring case.
+                lstQueriesOpportunities.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), CBool((";" & CStr(CurrentDataRowOpportunity("QryFilenames").ToString.ToUpper)).Contains(";" & fi.Name.Substring(0, fi.Name.Length).ToUpper & ";")))
             Next fi
         Catch ex As Exception
             LogError.Write(ex, "RefreshQueryListOpportunities")
@@ -229,6 +229,7 @@ Partial Public NotInheritable Class frmAbout
 
         ' The dialog is modal, so this handler returns only after it closes.
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 End Class
 
