@@ -65,7 +65,9 @@ Public Class Computer
             If System.IO.File.Exists(sProcessFileName) = True Then
                 Dim startInfo As New ProcessStartInfo()
                 startInfo.FileName = sProcessFileName
-                Process.Start(startInfo)
+                Dim oProcess As Process = Process.Start(startInfo)
+                ' Close releases the handle only; the started process keeps running.
+                If oProcess IsNot Nothing Then oProcess.Close()
             End If
         Catch
         End Try
@@ -253,9 +255,13 @@ Public Class Computer
             Dim query As New SelectQuery("Win32_processor")
             Dim search As New ManagementObjectSearcher(query)
             Dim info As ManagementObject
-            For Each info In search.Get()
-                sProcessorId = info("processorId").ToString()
-            Next
+            Using results As ManagementObjectCollection = search.Get()
+                For Each info In results
+                    sProcessorId = info("processorId").ToString()
+                    info.Dispose()
+                Next
+            End Using
+            search.Dispose()
         Catch ex As Exception
             Return "BFEBFBFF00000F47"
         End Try

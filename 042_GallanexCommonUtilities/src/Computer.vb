@@ -87,6 +87,10 @@ Public Class Computer
 
                 ' Start the process and wait for
                 objProcess = System.Diagnostics.Process.Start(objStartInfo)
+                If objProcess IsNot Nothing Then
+                    ' Close releases the handle only; the started process keeps running.
+                    objProcess.Close()
+                End If
 
             End If
         Catch
@@ -327,14 +331,22 @@ Public Class Computer
         Dim info As ManagementObject
 
         Try
-            For Each info In search.Get()
-                strProcessorId = info("processorId").ToString()
-            Next
+            Using results As ManagementObjectCollection = search.Get()
+                For Each info In results
+                    Try
+                        strProcessorId = info("processorId").ToString()
+                    Finally
+                        info.Dispose()
+                    End Try
+                Next
+            End Using
 
         Catch ex As Exception
             ' Any failure, including a processor with no ProcessorId value, returns this fixed
             ' string.
             Return "BFEBFBFF00000F47"
+        Finally
+            search.Dispose()
         End Try
 
         Return strProcessorId

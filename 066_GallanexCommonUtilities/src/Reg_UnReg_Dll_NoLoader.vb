@@ -221,7 +221,9 @@ Public Class Computer
             If File.Exists(sProcessFileName) Then
                 Dim startInfo As New ProcessStartInfo
                 startInfo.FileName = sProcessFileName
-                Diagnostics.Process.Start(startInfo)
+                Dim oProcess As Diagnostics.Process = Diagnostics.Process.Start(startInfo)
+                ' Close releases the handle only; the started process keeps running.
+                If oProcess IsNot Nothing Then oProcess.Close()
             End If
         Catch
         End Try
@@ -448,12 +450,16 @@ Public Class Computer
 
             Dim info As ManagementObject
             ' Enumerate through each processor
-            For Each info In search.Get()
-                ' Grab the processorId.
-                ' Note: with multiple processors the value
-                ' of the last one enumerated is kept
-                strProcessorId = info("processorId").ToString()
-            Next info
+            Using results As ManagementObjectCollection = search.Get()
+                For Each info In results
+                    ' Grab the processorId.
+                    ' Note: with multiple processors the value
+                    ' of the last one enumerated is kept
+                    strProcessorId = info("processorId").ToString()
+                    info.Dispose()
+                Next info
+            End Using
+            search.Dispose()
         Catch ex As Exception
             ' Default ProcessId
             Return "BFEBFBFF00000F47"

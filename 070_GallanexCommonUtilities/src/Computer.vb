@@ -68,7 +68,9 @@ Public Class Computer
                Dim psi As New ProcessStartInfo
                 psi.FileName = sProcessFileName
 
-                Process.Start(psi)
+                Dim oProcess As Process = Process.Start(psi)
+                ' Close releases the handle only; the started process keeps running.
+                If oProcess IsNot Nothing Then oProcess.Close()
                   
             End If
         Catch
@@ -269,9 +271,13 @@ Public Class Computer
             Dim win32Processor As New System.Management.SelectQuery("Win32_processor")
             Dim processorSearch As New System.Management.ManagementObjectSearcher(win32Processor)
             Dim mo As System.Management.ManagementObject
-            For Each mo In processorSearch.Get()
-                processorId = mo("processorId").ToString()
-            Next
+            Using results As System.Management.ManagementObjectCollection = processorSearch.Get()
+                For Each mo In results
+                    processorId = mo("processorId").ToString()
+                    mo.Dispose()
+                Next
+            End Using
+            processorSearch.Dispose()
         Catch ex As Exception
             Return "BFEBFBFF00000F47"
         End Try
