@@ -7,7 +7,7 @@ Public Class CreditCards
     Public Shared Function ValidateCCNumber(ByVal sCCNumber As String) As Boolean
         'Modulus 10 Check (aka Mod10/Luhn algorithm) to validate credit card checksum value
 
-        Dim iCount, KeyVal As Integer
+        Dim iCount, KeyVal, iDigits As Integer
         Dim sCurByte As String
         Dim Total As Integer
         Dim StartPos As Integer
@@ -28,7 +28,8 @@ Public Class CreditCards
 
             'see if we're a number, or -
             If IsNumeric(sCurByte) Then
-                KeyVal = iCount Mod 2 + StartPos
+                iDigits += 1
+                KeyVal = iDigits Mod 2
                 Select Case KeyVal
                     Case 3, 0
                         Total += CInt(sCurByte)
