@@ -37,7 +37,9 @@ Public Class TimerClass
             'sets member variable to current time
             lngCurTime = CInt(timeGetTime())
             'total time is current time minus start time
-            lngTotalTime = lngCurTime - lngStartTime
+            Dim lngDiff As Long = (CLng(lngCurTime) - CLng(lngStartTime)) And &HFFFFFFFFL
+            If lngDiff > Integer.MaxValue Then lngDiff -= &H100000000L
+            lngTotalTime = CInt(lngDiff)
 
         Catch ex As Exception
 

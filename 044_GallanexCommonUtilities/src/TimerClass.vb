@@ -2,7 +2,7 @@ Public Class TimerClass
     Private lngStartTime As Integer
     Private lngTotalTime As Integer
     Private lngCurTime As Integer
-    Private Declare Function timeGetTime Lib "winmm" () As Long
+    Private Declare Function timeGetTime Lib "winmm" () As Integer
     'Usage:
     '1 define a Variable:
     'Dim oTime As New TimerClass
@@ -36,7 +36,9 @@ Public Class TimerClass
         Try
             lngCurTime = timeGetTime
             ' Any exception is swallowed, leaving the previous total unchanged.
-            lngTotalTime = lngCurTime - lngStartTime
+            Dim lngDiff As Long = (CLng(lngCurTime) - CLng(lngStartTime)) And &HFFFFFFFFL
+            If lngDiff > Integer.MaxValue Then lngDiff -= &H100000000L
+            lngTotalTime = CInt(lngDiff)
         Catch ex As Exception
             'something went wrong
         End Try

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Public Class TimerClass
 
 	<DllImport("winmm", CharSet:=CharSet.Ansi, EntryPoint:="timeGetTime", ExactSpelling:=True, SetLastError:=True)> _
-	Private Shared Function timeGetTime() As Long
+	Private Shared Function timeGetTime() As Integer
 	End Function
 	Private lngStartTime As Integer
 	Private lngTotalTime As Integer
@@ -31,7 +31,9 @@ Public Class TimerClass
 			lngCurTime = timeGetTime()
 			' Elapsed milliseconds; if this step fails, the exception is swallowed and the
 			' previous total stays.
-			lngTotalTime = lngCurTime - lngStartTime
+			Dim lngDiff As Long = (CLng(lngCurTime) - CLng(lngStartTime)) And &HFFFFFFFFL
+			If lngDiff > Integer.MaxValue Then lngDiff -= &H100000000L
+			lngTotalTime = CInt(lngDiff)
 		Catch ex As Exception
 
 		End Try
