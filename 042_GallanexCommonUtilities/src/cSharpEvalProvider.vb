@@ -1,5 +1,6 @@
 Imports System.Text
 Imports System.IO
+Imports System.Collections.Generic
 Imports System.CodeDom.Compiler
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -25,6 +26,8 @@ Public Class cSharpEvalProvider
         End Set
     End Property
     Private m_oCompilerErrors As New CompilerErrorCollection
+    ' Compiled formula assemblies, keyed by their generated source, so each source compiles once.
+    Private Shared m_oAssemblyCache As New Dictionary(Of String, Reflection.Assembly)
 
     ' ------------------------------------------------------------------------
     ' Method   : Constructor
@@ -864,7 +867,15 @@ Public Class cSharpEvalProvider
                 ' The referenced assemblies and output options come from GallanexParameters on
                 ' cVBEvalProvider. The using directives at the top of the source compile only if
                 ' those references include the matching assemblies.
-                results = provider.CompileAssemblyFromSource(cVBEvalProvider.GallanexParameters(HostApplication, HostFramework), sb.ToString())
+                Dim cSource As String = sb.ToString()
+                assembly = Nothing
+                If TestMode = False Then
+                    SyncLock m_oAssemblyCache
+                        m_oAssemblyCache.TryGetValue(cSource, assembly)
+                    End SyncLock
+                End If
+                If assembly Is Nothing Then
+                results = provider.CompileAssemblyFromSource(cVBEvalProvider.GallanexParameters(HostApplication, HostFramework), cSource)
                 ' Test mode compiles only. The formula never runs, so no field is written and the
                 ' finally block's Record.Update never happens. CompilerErrors is replaced even
                 ' when it is empty.
@@ -873,9 +884,9 @@ Public Class cSharpEvalProvider
                     Return Nothing
                 End If
 
-                ' The Errors collection holds warnings as well as errors. Any entry, including a
-                ' warning, takes this branch and throws instead of running the formula.
-                If results.Errors.Count <> 0 Then
+                ' The Errors collection holds warnings as well as errors. Only a real error takes
+                ' this branch and throws instead of running the formula.
+                If results.Errors.HasErrors Then
                     Me.CompilerErrors = results.Errors
                     Dim ErrorString As String = ""
                     Dim ErrorCount As Integer = 0
@@ -902,6 +913,10 @@ Public Class cSharpEvalProvider
 
 
                 assembly = results.CompiledAssembly
+                SyncLock m_oAssemblyCache
+                    m_oAssemblyCache(cSource) = assembly
+                End SyncLock
+                End If
                 ' The type name must match the namespace and class written at the top of the
                 ' generated source. If either side changes alone, CreateInstance returns Nothing
                 ' and the next line throws.

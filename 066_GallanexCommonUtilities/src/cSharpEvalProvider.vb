@@ -1,6 +1,7 @@
 Imports System.CodeDom
 Imports System.CodeDom.Compiler
 Imports System.CodeDom.Compiler.CodeDomProvider
+Imports System.Collections.Generic
 Imports System.IO
 Imports System.Text
 Imports System.Windows.Forms
@@ -15,10 +16,12 @@ Public Class cSharpEvalProvider
     Private EntityManager As Object
 
     ''' <summary>
-    ''' This property is set only in test mode or when compilation reports entries. A successful run
+    ''' This property is set only in test mode or when compilation reports errors. A successful run
     ''' leaves the previous collection in place, so read it right after the call it belongs to.
     ''' </summary>
     Public Property CompilerErrors As New System.CodeDom.Compiler.CompilerErrorCollection
+    ' Compiled formula assemblies, keyed by their generated source, so each source compiles once.
+    Private Shared m_oAssemblyCache As New Dictionary(Of String, Reflection.Assembly)
 
     ''' <summary>
     ''' Constructor to pass in the parent object.
@@ -1270,55 +1273,70 @@ Public Class cSharpEvalProvider
             ' Nothing, no references are added and the Act types declared in the generated class
             ' cannot resolve.
             Try
-                ' *** Compile the code
-                results = provider.CompileAssemblyFromSource(GallanexParameters(HostApplication, HostFramework),
-                                                      sb.ToString())
-
-                ' Test mode only compiles. The reported entries, possibly none, go to
-                ' CompilerErrors and Nothing is returned whether compilation succeeded or not. The
-                ' script does not run, so no field is read or written.
-                If TestMode Then
-                    Me.CompilerErrors = results.Errors
-                    Return Nothing
+                ' *** Compile the code, once for each source: a later call with the same source runs
+                ' the assembly compiled for the first (test mode compiles every time and keeps none)
+                Dim cSource As String = sb.ToString()
+                asm = Nothing
+                If Not TestMode Then
+                    SyncLock m_oAssemblyCache
+                        m_oAssemblyCache.TryGetValue(cSource, asm)
+                    End SyncLock
                 End If
+                If asm Is Nothing Then
+                    results = provider.CompileAssemblyFromSource(GallanexParameters(HostApplication, HostFramework),
+                                                          cSource)
 
-                If results.Errors.Count <> 0 Then
-                    ' The full collection is kept here; the message thrown below holds at most ten
-                    ' entries, with the two filtered texts removed.
-                    Me.CompilerErrors = results.Errors
+                    ' Test mode only compiles. The reported entries, possibly none, go to
+                    ' CompilerErrors and Nothing is returned whether compilation succeeded or not. The
+                    ' script does not run, so no field is read or written.
+                    If TestMode Then
+                        Me.CompilerErrors = results.Errors
+                        Return Nothing
+                    End If
 
-                    Dim sErrorMessage As String = ""
-                    Dim iCount As Integer = 0
+                    If results.Errors.HasErrors Then
+                        ' The full collection is kept here; the message thrown below holds at most ten
+                        ' entries, with the two filtered texts removed.
+                        Me.CompilerErrors = results.Errors
 
-                    For Each er As System.CodeDom.Compiler.CompilerError In results.Errors
-                        ' Entries with these two texts are left out of the message. The
-                        ' unreachable-code entry is expected whenever the script returns on every
-                        ' path, because the wrapper always appends "return null;" after the try
-                        ' block.
-                        If er.ErrorText <> "Unreachable code detected" AndAlso
-                            Not er.ErrorText.Contains("you may need to supply runtime policy") Then
-                            ' Lines are separated by vbCr only. The replace shortens member names:
-                            ' "dValuate.EvalRunTime.GetValue(string, string)" becomes
-                            ' "GetValue(string, string)".
-                            sErrorMessage += "Line: " & (er.Line - 35).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
-                        End If
-                        ' The counter also advances for skipped entries, so the limit of 10 counts
-                        ' every entry, not only the shown ones. For example, 3 skipped and 7 shown
-                        ' entries still end the loop. With exactly 10 entries the limit note is
-                        ' added even though nothing was dropped.
-                        iCount += 1
-                        If iCount = 10 Then
-                            sErrorMessage += " ERR: error count exceeded 10" & vbCr & vbCr
-                            Exit For
-                        End If
-                    Next
+                        Dim sErrorMessage As String = ""
+                        Dim iCount As Integer = 0
 
-                    Throw New System.Exception("Compile Errors: " & vbCr & vbCr & sErrorMessage)
+                        For Each er As System.CodeDom.Compiler.CompilerError In results.Errors
+                            ' Entries with these two texts are left out of the message. The
+                            ' unreachable-code entry is expected whenever the script returns on every
+                            ' path, because the wrapper always appends "return null;" after the try
+                            ' block.
+                            If er.ErrorText <> "Unreachable code detected" AndAlso
+                                Not er.ErrorText.Contains("you may need to supply runtime policy") Then
+                                ' Lines are separated by vbCr only. The replace shortens member names:
+                                ' "dValuate.EvalRunTime.GetValue(string, string)" becomes
+                                ' "GetValue(string, string)".
+                                sErrorMessage += "Line: " & (er.Line - 35).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
+                            End If
+                            ' The counter also advances for skipped entries, so the limit of 10 counts
+                            ' every entry, not only the shown ones. For example, 3 skipped and 7 shown
+                            ' entries still end the loop. With exactly 10 entries the limit note is
+                            ' added even though nothing was dropped.
+                            iCount += 1
+                            If iCount = 10 Then
+                                sErrorMessage += " ERR: error count exceeded 10" & vbCr & vbCr
+                                Exit For
+                            End If
+                        Next
+
+                        Throw New System.Exception("Compile Errors: " & vbCr & vbCr & sErrorMessage)
+                    End If
                 End If
 
                 Dim LineFound As Boolean = True
                 Try
-                    asm = results.CompiledAssembly
+                    If asm Is Nothing Then
+                        asm = results.CompiledAssembly
+                        SyncLock m_oAssemblyCache
+                            m_oAssemblyCache(cSource) = asm
+                        End SyncLock
+                    End If
                     ' The name "dValuate.EvalRunTime" has to match the namespace and class written
                     ' into sb above, and "EvaluateIt" has to match the generated method. The
                     ' error-text cleanup above strips the same "dValuate.EvalRunTime." prefix. If
@@ -2277,41 +2295,56 @@ Public Class cSharpEvalProvider
             sb.Append("}" & vbCrLf)
 
             Try
-                ' *** Compile the code
-                results = provider.CompileAssemblyFromSource(GallanexParameters(HostApplication, HostFramework),
-                                                      sb.ToString())
-
-                ' As in Eval, test mode stores the compile entries and returns Nothing without
-                ' running the script.
-                If TestMode Then
-                    Me.CompilerErrors = results.Errors
-                    Return Nothing
+                ' *** Compile the code, once for each source: a later call with the same source runs
+                ' the assembly compiled for the first (test mode compiles every time and keeps none)
+                Dim cSource As String = sb.ToString()
+                asm = Nothing
+                If Not TestMode Then
+                    SyncLock m_oAssemblyCache
+                        m_oAssemblyCache.TryGetValue(cSource, asm)
+                    End SyncLock
                 End If
+                If asm Is Nothing Then
+                    results = provider.CompileAssemblyFromSource(GallanexParameters(HostApplication, HostFramework),
+                                                          cSource)
 
-                If results.Errors.Count <> 0 Then
-                    Me.CompilerErrors = results.Errors
+                    ' As in Eval, test mode stores the compile entries and returns Nothing without
+                    ' running the script.
+                    If TestMode Then
+                        Me.CompilerErrors = results.Errors
+                        Return Nothing
+                    End If
 
-                    Dim sErrorMessage As String = ""
-                    Dim iCount As Integer = 0
+                    If results.Errors.HasErrors Then
+                        Me.CompilerErrors = results.Errors
 
-                    For Each er As System.CodeDom.Compiler.CompilerError In results.Errors
-                        If er.ErrorText <> "Unreachable code detected" AndAlso
-                            Not er.ErrorText.Contains("you may need to supply runtime policy") Then
-                            sErrorMessage += "Line: " & (er.Line - 35).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
-                        End If
-                        iCount += 1
-                        If iCount = 10 Then
-                            sErrorMessage += " ERR: error count exceeded 10" & vbCr & vbCr
-                            Exit For
-                        End If
-                    Next
+                        Dim sErrorMessage As String = ""
+                        Dim iCount As Integer = 0
 
-                    Throw New System.Exception("Compile Errors: " & vbCr & vbCr & sErrorMessage)
+                        For Each er As System.CodeDom.Compiler.CompilerError In results.Errors
+                            If er.ErrorText <> "Unreachable code detected" AndAlso
+                                Not er.ErrorText.Contains("you may need to supply runtime policy") Then
+                                sErrorMessage += "Line: " & (er.Line - 35).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
+                            End If
+                            iCount += 1
+                            If iCount = 10 Then
+                                sErrorMessage += " ERR: error count exceeded 10" & vbCr & vbCr
+                                Exit For
+                            End If
+                        Next
+
+                        Throw New System.Exception("Compile Errors: " & vbCr & vbCr & sErrorMessage)
+                    End If
                 End If
 
                 Dim LineFound As Boolean = True
                 Try
-                    asm = results.CompiledAssembly
+                    If asm Is Nothing Then
+                        asm = results.CompiledAssembly
+                        SyncLock m_oAssemblyCache
+                            m_oAssemblyCache(cSource) = asm
+                        End SyncLock
+                    End If
                     eval = asm.CreateInstance("dValuate.EvalRunTime")
                     [cType] = eval.GetType()
 
