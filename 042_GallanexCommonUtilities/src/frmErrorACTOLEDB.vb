@@ -105,9 +105,11 @@ Public Class frmErrorACTOLEDB
                 si.UseShellExecute = True
                 pID = Process.Start(si)
 
-                ' This is a fixed five-second pause on the UI thread. The started process is not
-                ' waited on.
-                System.Threading.Thread.Sleep(5000)
+                ' The UI thread waits until the started script process has exited.
+                If pID IsNot Nothing Then
+                    pID.WaitForExit()
+                    pID.Dispose()
+                End If
 
                 If MessageBox.Show("Rebuild complete. Act! needs to be restarted after running script." + Microsoft.VisualBasic.ChrW(13) + Microsoft.VisualBasic.ChrW(13) + "Restart now?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                     ' If the restart helper is absent, nothing is started and nothing is shown.

@@ -107,8 +107,11 @@ Public Class frmErrorACTOLEDB
                 biocActDiagProcess = System.Diagnostics.Process.Start(oActDiagSwitches)
 
 
-                ' resting for a time to let the act diag routines to complete
-                System.Threading.Thread.Sleep(5000)
+                ' waiting until the act diag routines complete
+                If biocActDiagProcess IsNot Nothing Then
+                    biocActDiagProcess.WaitForExit()
+                    biocActDiagProcess.Dispose()
+                End If
                 If MessageBox.Show("Rebuild complete. Act! needs to be restarted after running script." & vbCr & vbCr & "Restart now?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
 
 
