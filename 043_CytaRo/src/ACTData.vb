@@ -121,7 +121,7 @@ Public Class ACTData
 
         Try
             ' Create Connection and Command
-            Dim command As New OleDbCommand(SelectCommand, New OleDbConnection(CurrentConnectionString))
+            Using connection As New OleDbConnection(CurrentConnectionString), command As New OleDbCommand(SelectCommand, connection)
             ' CommandTimeout is in seconds, so a query may run for five minutes before it fails.
             command.CommandTimeout = 300
 
@@ -136,6 +136,7 @@ Public Class ACTData
 
                 Return oDTData
 
+            End Using
             End Using
 
         Catch ex As System.Exception

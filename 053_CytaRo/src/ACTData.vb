@@ -161,6 +161,8 @@ Public Class ACTData
         Catch ex As Exception
             Throw ex
         Finally
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If connection IsNot Nothing Then connection.Dispose()
         End Try
 
     End Function
