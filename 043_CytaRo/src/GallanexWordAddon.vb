@@ -701,13 +701,14 @@ Public Class GallanexWordAddon
 
             End If
 
-            Return Nothing
+            Return OLItem
         Catch ex As Exception
             LogError.Write(ex, "GetEmailItem")
+        Finally
+            If inspector IsNot Nothing Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(inspector)
+            End If
         End Try
-        If inspector IsNot Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(inspector)
-        End If
     End Function
 
 #End Region
