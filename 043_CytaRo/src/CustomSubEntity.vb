@@ -55,9 +55,10 @@ Public Class CustomSubEntity
 
                         Dim displayName As String = dr("DISPLAYNAME")
                         Dim preTextLabel As String = dr("DISPLAYNAME")
-                        ' A DBNull DISPLAYNAME or FUNCTIONCOLUMN makes the String conversion
-                        ' throw, so every row with a physical column needs both filled.
-                        Dim functionColumn As String = dr("FUNCTIONCOLUMN")
+                        ' A DBNull DISPLAYNAME makes the String conversion throw, so every row
+                        ' with a physical column needs it filled.
+                        Dim functionColumn As String = Nothing
+                        If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then functionColumn = dr("FUNCTIONCOLUMN")
 
                         If lShowColumnNames Then
                             allFields.Add(New Objects.ObjectMergeField(colName, displayName & " [" & EntityName & "." & colName & "]", colName, preTextLabel, functionColumn, EntityName))

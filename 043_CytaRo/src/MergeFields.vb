@@ -29,7 +29,7 @@ Public Class MergeFields
             Dim strDisplayName As String = CStr(dr("DISPLAYNAME"))
             Dim strColumnName As String = CStr(dr("DISPLAYNAME"))
 
-            strAlias = CStr(dr("FUNCTIONCOLUMN"))
+            If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then strAlias = CStr(dr("FUNCTIONCOLUMN"))
 
             If dr("PHYSICAL_COLUMN").ToString.Contains("BUSINESS_STATE") Then
                 strKey = ""

@@ -308,12 +308,12 @@ Public Class Activities
                             sPhysicalColumn = "EDITUSERNAME"
                     End Select
 
-                    ' CStr of a DBNull DISPLAYNAME or FUNCTIONCOLUMN throws InvalidCastException,
-                    ' which aborts the whole list.
+                    ' CStr of a DBNull DISPLAYNAME throws InvalidCastException, which aborts the
+                    ' whole list.
                     DisplayName = CStr(dr("DISPLAYNAME"))
                     ' The field name is the display name, not the column name.
                     FieldName = CStr(dr("DISPLAYNAME"))
-                    FunctionName = CStr(dr("FUNCTIONCOLUMN"))
+                    If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then FunctionName = CStr(dr("FUNCTIONCOLUMN"))
                     If lShowColumnNames Then
                         ' Label example: "Region [TOOLKITEXTENDED_ACTV.REGION]". The last argument
                         ' marks the field with the extended view name rather than "OBJ:Activity".

@@ -55,7 +55,7 @@ Public Class CustomSubEntity
 
                     DisplayName = CStr(dr("DISPLAYNAME"))
                     FieldName = CStr(dr("DISPLAYNAME"))
-                    FunctionName = CStr(dr("FUNCTIONCOLUMN"))
+                    If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then FunctionName = CStr(dr("FUNCTIONCOLUMN"))
                     If lShowColumnNames Then
                         custMergeFields.Add(New Objects.ObjectMergeField(sPhysicalColumn, DisplayName & " [" & EntityName & "." & sPhysicalColumn & "]", sPhysicalColumn, FieldName, FunctionName, EntityName))
                     Else
