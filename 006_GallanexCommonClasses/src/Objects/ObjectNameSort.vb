@@ -28,13 +28,13 @@ Namespace Objects
 
         ''' <summary>
         ''' Reads the Name member of both items by late binding, so each item must expose Name.
-        ''' Lower-casing both names makes the order case-insensitive.
+        ''' The names compare by the compare info and options the sorter was made with.
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-            Dim ThisOne As String = LCase(x.Name)
-            Dim ThatOne As String = LCase(y.Name)
+            Dim ThisOne As String = x.Name
+            Dim ThatOne As String = y.Name
             'return the comparison
-            Return ThisOne.CompareTo(ThatOne)
+            Return myComp.Compare(ThisOne, ThatOne, myOptions)
         End Function
 
 #End Region

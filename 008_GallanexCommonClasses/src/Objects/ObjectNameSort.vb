@@ -14,11 +14,11 @@ Namespace Objects
         Function Compare(ByVal x As Object, ByVal y As Object) As Integer _
             Implements System.Collections.IComparer.Compare
 
-            ' x and y are late bound and need a Name member. LCase makes the order
-            ' case-insensitive, so "abc" and "ABC" compare equal.
-            Dim s As String = LCase(x.Name)
-            Dim ss As String = LCase(y.Name)
-            Return s.CompareTo(ss)
+            ' x and y are late bound and need a Name member. The names compare by the
+            ' compare info and options the sorter was made with.
+            Dim s As String = x.Name
+            Dim ss As String = y.Name
+            Return myComp.Compare(s, ss, myOptions)
         End Function
     End Class
 End Namespace

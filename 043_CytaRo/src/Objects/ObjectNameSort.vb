@@ -11,10 +11,10 @@ Public Class ObjectNameSort
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer _
             Implements System.Collections.IComparer.Compare
-            Dim xEval As String = LCase(x.Name)
-            Dim yEval As String = LCase(y.Name)
+            Dim xEval As String = x.Name
+            Dim yEval As String = y.Name
 
-            Return xEval.CompareTo(yEval)
+            Return myComp.Compare(xEval, yEval, myOptions)
         End Function
 
     End Class
