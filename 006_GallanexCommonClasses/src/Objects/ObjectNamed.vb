@@ -75,11 +75,9 @@ Namespace Objects
         ''' <summary>
         ''' Returns the name, not the value; Text gives the value's string form.
         ''' </summary>
-        Public ReadOnly Property Tostring() As Object
-            Get
-                Return Me.DisplayName
-            End Get
-        End Property
+        Public Overrides Function ToString() As String
+            Return Me.DisplayName
+        End Function
 
 #End Region
 

@@ -77,11 +77,9 @@ Public Class ObjectNamed
   ''' <summary>
   ''' Returns the name, not the value's text; Text gives the value's text.
   ''' </summary>
-  Public ReadOnly Property Tostring() As Object
-    Get
-      Return DisplayName
-    End Get
-  End Property
+  Public Overrides Function ToString() As String
+    Return DisplayName
+  End Function
 
 End Class
 

@@ -61,12 +61,10 @@ Namespace Objects
         ' Summary:
         '     Returns the name of the object.
 
-        Public ReadOnly Property Tostring() As Object
-            Get
-                ' Returns the name, not the value's text.
-                Return Me.DisplayName
-            End Get
-        End Property
+        Public Overrides Function ToString() As String
+            ' Returns the name, not the value's text.
+            Return Me.DisplayName
+        End Function
 
     End Class
 End Namespace

@@ -53,11 +53,9 @@ Public Class ObjectNamed
         End Set
     End Property
 
-    Public ReadOnly Property Tostring As Object
-        Get
-            Return DisplayName
-        End Get
-    End Property
+    Public Overrides Function ToString() As String
+        Return DisplayName
+    End Function
 
     End Class
 
