@@ -32,7 +32,9 @@ Public Class frmAddTable
     End Sub
 
     Private Sub listBoxFieldsSelected_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listBoxFieldsSelected.DoubleClick
-        listBoxFieldsSelected.Items.Remove(listBoxFieldsSelected.SelectedItem)
+        If listBoxFieldsSelected.SelectedIndex > -1 Then
+            listBoxFieldsSelected.Items.RemoveAt(listBoxFieldsSelected.SelectedIndex)
+        End If
         Me.UpdateButtonsUI()
     End Sub
 
@@ -44,7 +46,9 @@ Public Class frmAddTable
     End Sub
 
     Private Sub uiBtnremove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnremove.Click
-        listBoxFieldsSelected.Items.Remove(listBoxFieldsSelected.SelectedItem)
+        If listBoxFieldsSelected.SelectedIndex > -1 Then
+            listBoxFieldsSelected.Items.RemoveAt(listBoxFieldsSelected.SelectedIndex)
+        End If
         Me.UpdateButtonsUI()
     End Sub
 
