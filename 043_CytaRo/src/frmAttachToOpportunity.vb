@@ -46,8 +46,9 @@ Public Class frmAttachToOpportunity
             Me.HostApplication.ApplicationState.CurrentContact = Gallanex.Common.Classes.Contacts.GetContactbyCriteria(Me.HostFramework, "TBL_CONTACT", "BUSINESS_EMAIL", Act.Framework.Lookups.OperatorEnum.EqualTo, Me.EmailItem.SenderEmailAddress)
 
         Catch ex As Exception
-            ' Errors are only logged; the form is still created.
+            ' Errors are logged and any earlier current contact is cleared; the form is still created.
             LogError.Write(ex, "New")
+            If Me.HostApplication IsNot Nothing Then Me.HostApplication.ApplicationState.CurrentContact = Nothing
         End Try
 
 
@@ -146,6 +147,7 @@ Public Class frmAttachToOpportunity
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnAttach_Click")
+            MessageBox.Show("The email could not be attached: " & ex.Message, "Attach opportunity", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -137,6 +137,7 @@ Public Class frmAttachToOpportunity
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnAttach_Click")
+            MessageBox.Show("The email could not be attached: " & ex.Message, "Attach opportunity", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
