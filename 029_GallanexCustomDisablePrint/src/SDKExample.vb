@@ -61,6 +61,7 @@ Public Class SDKExample
             ' then skipped, so the navigation bar is never looked up for this logon.
             AddMenuItem(Gallanex_URN_ViewName, AssemblyInfo.Product & "...", _
                         AddressOf Me.OpenAbout, HostApplication, 0, True, Nothing)
+            RemoveHandler tmrRefreshNavBar.Tick, AddressOf tmrRefreshNavBar_tick
             AddHandler tmrRefreshNavBar.Tick, AddressOf tmrRefreshNavBar_tick
             ' The first pass runs about a second after logon rather than during it.
             tmrRefreshNavBar.Enabled = True
