@@ -494,8 +494,8 @@ Public Class ACTAPPFunctions
             ACTAPP.RevokeCommand(urn)
             Dim ControlToRemove As Act.UI.Core.CommandBarControl = CType(ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(urn), Act.UI.Core.CommandBarControl)
             If Not ControlToRemove Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    Dim bar As Act.UI.Core.CommandBarControl = CType(ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(7))), Act.UI.Core.CommandBarControl)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    Dim bar As Act.UI.Core.CommandBarControl = CType(ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(9))), Act.UI.Core.CommandBarControl)
                     bar.RemoveSubItem(ControlToRemove)
                 Else
                     Dim bar As Act.UI.Core.CommandBarControl = CType(ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)), Act.UI.Core.CommandBarControl)

@@ -466,8 +466,8 @@ Public Class ACTAPPFunctions
             ACTAPP.RevokeCommand(urn)
             Dim ACT_MENU As Act.UI.Core.CommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(urn)
             If Not ACT_MENU Is Nothing Then
-                If urn.Substring(0, 7).ToUpper = "GALLANEX:" Then
-                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(7))).RemoveSubItem(ACT_MENU)
+                If urn.Substring(0, 9).ToUpper = "GALLANEX:" Then
+                    ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn.Substring(9))).RemoveSubItem(ACT_MENU)
                 Else
                     ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)).RemoveSubItem(ACT_MENU)
                 End If
