@@ -146,9 +146,9 @@ Public NotInheritable Class LogError
 
 
             Try
-                ' And evaluates both sides, so a Nothing TargetSite throws here and the Catch sets
-                ' level 3. The dialog then shows even when only the log marker file exists.
-                If File.Exists("c:\GallanexDebug.txt") = True And myException.TargetSite.Name = "AddBatchToCache" Then
+                ' AndAlso stops at the first false test, so a Nothing TargetSite is never
+                ' dereferenced here.
+                If File.Exists("c:\GallanexDebug.txt") = True AndAlso myException.TargetSite IsNot Nothing AndAlso myException.TargetSite.Name = "AddBatchToCache" Then
                     ' With the debug marker file present, failures in AddBatchToCache are logged
                     ' but the dialog is suppressed.
                     LogErrorLevel = 2
