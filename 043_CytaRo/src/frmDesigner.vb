@@ -32,9 +32,9 @@ Public Class frmDesigner
                 ' "Provider=ACTOLEDB2.1;Data Source=C:\Data\Main.pad;User ID=u1;Password=p;Connect
                 ' Timeout=30".
                 connString = _
-                    "Provider=ACTOLEDB2.1;Data Source=" + databaseName + _
-                    ";User ID=" + userName + _
-                    ";Password=" + password + _
+                    "Provider=ACTOLEDB2.1;Data Source=" + QuoteConnValue(databaseName) + _
+                    ";User ID=" + QuoteConnValue(userName) + _
+                    ";Password=" + QuoteConnValue(password) + _
                     ";Connect Timeout=" + connectTimeout
                 Return connString
 
@@ -46,6 +46,12 @@ Public Class frmDesigner
 
         End Get
     End Property
+    Private Shared Function QuoteConnValue(ByVal value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny(New Char() {";"c, "="c, """"c, "'"c}) < 0 Then
+            Return value
+        End If
+        Return """" + value.Replace("""", """""") + """"
+    End Function
     Public Property MyRecord() As Boolean
         Get
             Return _MyRecord
@@ -246,11 +252,12 @@ Public Class frmDesigner
         Try
             ' The block dialog gets the current field list, the selected table's value and the
             ' connection string.
-            Dim frmAddChildBlock As New frmAddBlock(listBoxFields.Items, lstTables.SelectedValue, Me.ConnectString)
+            Using frmAddChildBlock As New frmAddBlock(listBoxFields.Items, lstTables.SelectedValue, Me.ConnectString)
 
             If frmAddChildBlock.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 AddChildBlock(False, frmAddChildBlock.RealName, frmAddChildBlock.DisplayName, frmAddChildBlock.EntityName)
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "btnAddBlock_Click")
@@ -266,10 +273,11 @@ Public Class frmDesigner
             If IsInsideTable() Then
                 MessageBox.Show("Tables cannot be inside other tables. Please move the cursor outside an existing table.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-                Dim frmTable As New frmAddTable(listBoxFields.Items)
+                Using frmTable As New frmAddTable(listBoxFields.Items)
                 If frmTable.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     AddTable(frmTable.listBoxFieldsSelected.Items)
                 End If
+                End Using
             End If
 
         Catch ex As Exception
@@ -442,12 +450,12 @@ Public Class frmDesigner
 
         Try
 
-            Dim OpenFileDialog1 As New OpenFileDialog
+            Using OpenFileDialog1 As New OpenFileDialog
             OpenFileDialog1.Title = "Open: ACT! Database"
             OpenFileDialog1.AddExtension = False
             OpenFileDialog1.Filter = "ACT Database Files|*.pad|All Files| *.*"
             If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                Dim frmLogin As New frmLogin("Log on to " + System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName))
+                Using frmLogin As New frmLogin("Log on to " + System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName))
                 If frmLogin.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     ' Preferences change only after both the file dialog and the login dialog
                     ' return OK. RefreshUI then tests the new credentials.
@@ -456,7 +464,9 @@ Public Class frmDesigner
                     Preferences.SetValue("Password", Pw.Encrypt(frmLogin.txtPassword.Text))
                     RefreshUI()
                 End If
+                End Using
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "OpenDatabase")
@@ -639,8 +649,9 @@ Public Class frmDesigner
                         End If
 
                     Catch ex As Exception
-                        ' On failure the variable added above stays in the document and nothing is
-                        ' logged.
+                        ' On failure the variable added above stays in the document and the error
+                        ' is logged.
+                        LogError.Write(ex, "addField")
                         Exit Sub
                     End Try
                 End If
@@ -697,6 +708,9 @@ Public Class frmDesigner
                 Next
                 Try
                     FieldTable.Borders.Enable = True
+                    FieldTable.Rows(1).Shading.BackgroundPatternColor = -553582746
+                    FieldTable.Rows(1).Range.Font.Bold = True
+                    FieldTable.Rows(1).Range.Font.Italic = True
                     FieldTable.Rows(2).Range.Font.Bold = 0
                 Catch ex As Exception
                     FieldTable.Rows(1).Shading.BackgroundPatternColor = -553582746
