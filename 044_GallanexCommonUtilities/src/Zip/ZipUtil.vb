@@ -23,7 +23,7 @@ Public Module ZipUtil
       bInUse = True
       iFileWaitCount = 0
       ' bInUse ends True when the output file is free. After 11 one-second waits it ends False: no
-      ' zip is written, but True is still returned.
+      ' zip is written and False is returned.
       Do While Computer.FileInUse(outputPathAndFile) = True
         Thread.Sleep(1000)
         iFileWaitCount += 1
@@ -112,7 +112,7 @@ Public Module ZipUtil
 
       End If
 
-      Return True
+      Return bInUse
 
     Catch oExcept As Exception
       Throw oExcept
@@ -170,7 +170,7 @@ Public Module ZipUtil
 
     Try
 
-      Dim s As ZipInputStream = New ZipInputStream(File.OpenRead(zipPathAndFile))
+      Using s As ZipInputStream = New ZipInputStream(File.OpenRead(zipPathAndFile))
 
       'set password if exists
       If Not password Is Nothing AndAlso password <> String.Empty Then
@@ -229,7 +229,7 @@ Public Module ZipUtil
             If File.Exists(strFullName) = False Or Overwrite = True Then
 
               'open file stream to unzip to
-              Dim streamWriter As FileStream = File.Create(strFullName)
+              Using streamWriter As FileStream = File.Create(strFullName)
 
               Dim size As Integer = 2048
               Dim data(2048 - 1) As Byte
@@ -245,6 +245,7 @@ Public Module ZipUtil
 
               'close file stream
               streamWriter.Close()
+              End Using
             End If
 
           End If
@@ -255,6 +256,7 @@ Public Module ZipUtil
 
       'close input stream 
       s.Close()
+      End Using
 
       'Delete Zip File
       If deleteZipFile = True Then

@@ -121,7 +121,7 @@ Public Module ZipUtil
 
         Try
 
-            Dim s As New ZipInputStream(File.OpenRead(zipPathAndFile))
+            Using s As New ZipInputStream(File.OpenRead(zipPathAndFile))
 
             If Not password Is Nothing AndAlso password <> String.Empty Then
                 s.Password = password
@@ -174,7 +174,7 @@ Public Module ZipUtil
                         If Not (File.Exists(fullPath)) = True Or Overwrite = True Then
 
                             ' Doesn't exist so create
-                            Dim streamWriter As FileStream = File.Create(fullPath)
+                            Using streamWriter As FileStream = File.Create(fullPath)
 
                             Dim size As Integer = 2048
                             Dim data(2047) As Byte
@@ -191,6 +191,7 @@ Public Module ZipUtil
                             Loop
 
                             streamWriter.Close()
+                            End Using
 
                         End If
 
@@ -204,6 +205,7 @@ Public Module ZipUtil
             Loop
 
             s.Close()
+            End Using
 
             ' The zip is deleted only after every entry is read. An exception is rethrown before
             ' this point, so the file remains.
