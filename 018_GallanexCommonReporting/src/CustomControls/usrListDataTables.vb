@@ -155,7 +155,12 @@ Public Class usrListDataTables
             Next
             ' Handlers are detached before the panels are removed so that SetDataSetString can
             ' rebuild the panels from the report's current state.
+            Dim oldControls(Me.Controls.Count - 1) As Control
+            Me.Controls.CopyTo(oldControls, 0)
             Me.Controls.Clear()
+            For Each oldCtl As Control In oldControls
+                oldCtl.Dispose()
+            Next
             SetDataSetString()
         Catch ex As Exception
             Utilities.LogError.Write(ex, "RefreshUI")

@@ -193,7 +193,12 @@ Public Class usrListDataTables
                 End If
             Next
 
+            Dim oldControls(Me.Controls.Count - 1) As Control
+            Me.Controls.CopyTo(oldControls, 0)
             Me.Controls.Clear()
+            For Each oldCtl As Control In oldControls
+                oldCtl.Dispose()
+            Next
             Me.SetDataSetString()
         Catch ex As Exception
             LogError.Write(ex, "RefreshUI")

@@ -136,7 +136,12 @@ Namespace CustomControls
 
                 ' Clearing makes SetDataSetString create every panel again, with fresh TableOrder
                 ' values.
+                Dim oldControls(Me.Controls.Count - 1) As Control
+                Me.Controls.CopyTo(oldControls, 0)
                 Me.Controls.Clear()
+                For Each oldCtl As Control In oldControls
+                    oldCtl.Dispose()
+                Next
 
                 SetDataSetString()
             Catch ex As Exception
