@@ -187,7 +187,7 @@ Public Class frmDataset
                 ' The clone goes in before the previous sibling and then the original is removed.
                 ' For example, a node at index 2 puts its clone at 1, and the original shifts to 3
                 ' before it goes.
-                vpNode.Parent.Nodes.Insert(vpNode.Index - 1, vpNode.Clone)
+                If vpNode.Parent Is Nothing Then lstChildrenSelected.Nodes.Insert(vpNode.Index - 1, vpNode.Clone) Else vpNode.Parent.Nodes.Insert(vpNode.Index - 1, vpNode.Clone)
                 vpNode.Remove()
             End If
         Catch ex As Exception
@@ -202,7 +202,7 @@ Public Class frmDataset
                 ' The step is +2 because the original still holds its slot during the insert. For
                 ' example, a node at 1 puts its clone at 3, and the clone ends at 2 once index 1
                 ' is removed.
-                vpNode.Parent.Nodes.Insert(vpNode.Index + 2, vpNode.Clone)
+                If vpNode.Parent Is Nothing Then lstChildrenSelected.Nodes.Insert(vpNode.Index + 2, vpNode.Clone) Else vpNode.Parent.Nodes.Insert(vpNode.Index + 2, vpNode.Clone)
                 vpNode.Remove()
             End If
         Catch ex As Exception
