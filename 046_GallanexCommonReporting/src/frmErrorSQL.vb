@@ -25,7 +25,7 @@ Public Class frmErrorSQL
     ' Reads the text boxes, not the stored fields, so edits made in the dialog reach the mail
     ' body.
     sErrors = txtmessage.Text & System.Environment.NewLine & System.Environment.NewLine & System.Environment.NewLine & txtSelectCommand.Text
-    System.Diagnostics.Process.Start("mailto:support@vendor.example?subject=ACTOLEDB.2 Error&body=" & sErrors)
+    System.Diagnostics.Process.Start("mailto:support@vendor.example?subject=ACTOLEDB.2 Error&body=" & System.Uri.EscapeDataString(sErrors))
   End Sub
 
 
