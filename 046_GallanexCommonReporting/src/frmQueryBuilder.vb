@@ -9,24 +9,34 @@ Public Class frmQueryBuilder
     Private usrQueryBuilder As usrQueryBuilder
 
     ''' <summary>
-    ''' Reads and writes go to the hosted control, not to the fields above, so the control must have
-    ''' been created in New.
+    ''' Reads and writes go to the hosted control; if it could not be created in New, they go to
+    ''' the fields above.
     ''' </summary>
     Public Property SQLQueryString() As String
         Get
+            If usrQueryBuilder Is Nothing Then Return _SQLQueryString
             Return usrQueryBuilder.SQLQueryString
         End Get
         Set(ByVal value As String)
-            usrQueryBuilder.SQLQueryString = value
+            If usrQueryBuilder Is Nothing Then
+                _SQLQueryString = value
+            Else
+                usrQueryBuilder.SQLQueryString = value
+            End If
         End Set
     End Property
 
     Public Property SQLQueryLayout() As String
         Get
+            If usrQueryBuilder Is Nothing Then Return _SQLQueryLayout
             Return usrQueryBuilder.SQLQueryLayout
         End Get
         Set(ByVal value As String)
-            usrQueryBuilder.SQLQueryLayout = value
+            If usrQueryBuilder Is Nothing Then
+                _SQLQueryLayout = value
+            Else
+                usrQueryBuilder.SQLQueryLayout = value
+            End If
         End Set
     End Property
 
@@ -47,6 +57,9 @@ Public Class frmQueryBuilder
             usrQueryBuilder.BringToFront()
 
         Catch ex As Exception
+            usrQueryBuilder = Nothing
+            _SQLQueryString = QueryString
+            _SQLQueryLayout = QueryLayout
             MessageBox.Show(ex.Message, "usrQueryBuilder", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
