@@ -362,16 +362,19 @@ End Sub"
                     XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
                     RibbonStatusBar1.Visible = False
                     ' The handler is detached while pages are selected from code, so
-                    ' SelectedPageChanging does not re-enter ShowPage. It is reattached right
-                    ' after.
+                    ' SelectedPageChanging does not re-enter ShowPage. It is reattached in the
+                    ' Finally.
                     RemoveHandler Me.RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
                     Me.SuspendLayout()
-                    XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageSchedule
-                    AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
-                    pnlReminders.BringToFront()
-                    pnlReminders.Visible = True
-                    pnlReportCover.Visible = True
-                    Me.ResumeLayout()
+                    Try
+                        XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageSchedule
+                        pnlReminders.BringToFront()
+                        pnlReminders.Visible = True
+                        pnlReportCover.Visible = True
+                    Finally
+                        AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
+                        Me.ResumeLayout()
+                    End Try
                 Case RibbonPageWizard.Name.ToUpper()
                     RibbonStatusBar1.Visible = False
                     Try
@@ -381,12 +384,15 @@ End Sub"
 
                     RemoveHandler Me.RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
                     Me.SuspendLayout()
-                    XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
-                    AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
-                    pnlContainerFillQuery.BringToFront()
-                    pnlContainerFillQuery.Visible = True
-                    pnlReportCover.Visible = True
-                    Me.ResumeLayout()
+                    Try
+                        XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
+                        pnlContainerFillQuery.BringToFront()
+                        pnlContainerFillQuery.Visible = True
+                        pnlReportCover.Visible = True
+                    Finally
+                        AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
+                        Me.ResumeLayout()
+                    End Try
                 Case RibbonPageQuery.Name.ToUpper
                     RibbonStatusBar1.Visible = False
                     Try
@@ -405,12 +411,15 @@ End Sub"
 
                     RemoveHandler Me.RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
                     Me.SuspendLayout()
-                    XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
-                    AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
-                    pnlContainerFillQuery.BringToFront()
-                    pnlContainerFillQuery.Visible = True
-                    pnlReportCover.Visible = True
-                    Me.ResumeLayout()
+                    Try
+                        XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
+                        pnlContainerFillQuery.BringToFront()
+                        pnlContainerFillQuery.Visible = True
+                        pnlReportCover.Visible = True
+                    Finally
+                        AddHandler Me.RibbonControl.SelectedPageChanging, AddressOf Me.RibbonControl_SelectedPageChanging
+                        Me.ResumeLayout()
+                    End Try
                 Case RibbonPageLayout.Name.ToUpper
                     RibbonStatusBar1.Visible = False
                     pnlReportCover.Visible = False
@@ -421,9 +430,10 @@ End Sub"
                 Case "RibbonPageHTML".ToUpper
 
             End Select
-            Me.ResumeLayout()
         Catch ex As Exception
             LogError.Write(ex, "ShowPage")
+        Finally
+            Me.ResumeLayout()
         End Try
     End Sub
 

@@ -61,30 +61,36 @@ Partial Public Class frmReportDesigner
                     Report.DataSource = GetDataSet(Report.CurrentConnectionString, Report.CurrentDatabase, Report.ReportDataSet, Report.QueryString, Report.QueryTableName, True)
                     ' Setting SelectedPage here would raise this event again. The handler is
                     ' detached first so the redirect to the Column page does not re-enter this
-                    ' method. It must be re-attached straight after.
+                    ' method. It is re-attached in the Finally below.
                     RemoveHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
                     ' This nested SuspendLayout is balanced by the ResumeLayout at the end of this
-                    ' branch. The outer one is balanced by the ResumeLayout after
-                    ' RefreshFieldList.
+                    ' branch. The outer one is balanced by the ResumeLayout in the Finally block of
+                    ' this method.
                     SuspendLayout()
-                    XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
-                    AddHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
-                    ' The ribbon stays on the Column page while the table panel is shown on top of
-                    ' the designer.
-                    pnlContainerFillTables.BringToFront()
-                    pnlContainerFillTables.Visible = True
-                    ResumeLayout()
+                    Try
+                        XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
+                        ' The ribbon stays on the Column page while the table panel is shown on top of
+                        ' the designer.
+                        pnlContainerFillTables.BringToFront()
+                        pnlContainerFillTables.Visible = True
+                    Finally
+                        AddHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
+                        ResumeLayout()
+                    End Try
                 Case RibbonPageQuery.Name.ToUpper
                     Report.DataSource = GetDataSet(Report.CurrentConnectionString, Report.CurrentDatabase, Report.ReportDataSet, Report.QueryString, Report.QueryTableName, True)
                     RemoveHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
                     SuspendLayout()
-                    XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
-                    AddHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
-                    ' The ribbon stays on the Column page while the query panel is shown on top of
-                    ' the designer.
-                    pnlContainerFillQuery.BringToFront()
-                    pnlContainerFillQuery.Visible = True
-                    ResumeLayout()
+                    Try
+                        XrDesignRibbonController1.RibbonControl.SelectedPage = RibbonPageColumn
+                        ' The ribbon stays on the Column page while the query panel is shown on top of
+                        ' the designer.
+                        pnlContainerFillQuery.BringToFront()
+                        pnlContainerFillQuery.Visible = True
+                    Finally
+                        AddHandler RibbonControl.SelectedPageChanging, AddressOf RibbonControl_SelectedPageChanging
+                        ResumeLayout()
+                    End Try
                 Case RibbonPageLayout.Name.ToUpper
                     ' Only the table list whose report path matches the report in the design panel
                     ' refreshes its filters.
@@ -101,7 +107,6 @@ Partial Public Class frmReportDesigner
             ' The field list is rebuilt on every page change, so it follows whatever data source
             ' the branch above assigned.
             RefreshFieldList(True)
-            ResumeLayout()
         Catch oledbex As System.Data.OleDb.OleDbException
             Dim frmError As New frmErrorACTOLEDB(oledbex, Report.QueryString)
             If frmError.ShowDialog(FindForm()) = Windows.Forms.DialogResult.Yes Then
@@ -109,6 +114,8 @@ Partial Public Class frmReportDesigner
             End If
         Catch ex As Exception
             Call Write(ex, "RibbonControl_SelectedPageChanging")
+        Finally
+            ResumeLayout()
         End Try
     End Sub
 
