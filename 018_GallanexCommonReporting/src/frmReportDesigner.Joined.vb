@@ -731,7 +731,7 @@ Partial Public Class frmReportDesigner
                                 Dim drb As New DetailReportBand
                                 drb.Name = uniqueTableName
                                 ' set the items name and data memeber.
-                                drb.DataMember = DirectCast(Report.Bands(parentTable), DetailReportBand).DataMember + "." + uniqueTableName
+                                drb.DataMember = DirectCast(Report.FindControl(parentTable, True), DetailReportBand).DataMember + "." + uniqueTableName
                                 drb.PrintOnEmptyDataSource = False
 
                                 ' create the sub band information
@@ -747,7 +747,7 @@ Partial Public Class frmReportDesigner
                                 drb.Bands.AddRange(New Band() {detailBand, groupHead})
                                 ' Here the new band is nested inside the parent's band instead of
                                 ' sitting at the report's top level.
-                                DirectCast(Report.Bands(parentTable), DetailReportBand).Bands.AddRange(New Band() {drb})
+                                DirectCast(Report.FindControl(parentTable, True), DetailReportBand).Bands.AddRange(New Band() {drb})
                                 ' add the new detail band and its items to the container.
                                 ' this link will allow us to remove the band and all its children later.
                                 Dim host As System.ComponentModel.Design.IDesignerHost = TryCast(DesignPanel.GetService(GetType(IDesignerHost)), IDesignerHost)
@@ -986,8 +986,8 @@ Partial Public Class frmReportDesigner
         Dim t As TableInfoClass
         For k As Integer = 0 To TableInfoArray.Length - 1
             t = New TableInfoClass(TableInfoArray(k))
-            ' Table names match without regard to case.
-            If ChildTableName.ToUpper = t.TableName.ToUpper Then
+            ' Table and alias names match without regard to case.
+            If ChildTableName.ToUpper = t.TableName.ToUpper OrElse String.Equals(ChildTableName, t.AliasName, StringComparison.OrdinalIgnoreCase) Then
                 Return True
             End If
         Next

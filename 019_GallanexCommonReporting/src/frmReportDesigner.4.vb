@@ -481,7 +481,7 @@ Partial Public Class frmReportDesigner
                                 Dim drb As New DetailReportBand
                                 drb.Name = uniqueTableName
                                 ' set the items name and data memeber.
-                                drb.DataMember = DirectCast(Report.Bands(parentTable), DetailReportBand).DataMember + "." + uniqueTableName
+                                drb.DataMember = DirectCast(Report.FindControl(parentTable, True), DetailReportBand).DataMember + "." + uniqueTableName
                                 drb.PrintOnEmptyDataSource = False
 
                                 ' create the sub band information
@@ -497,7 +497,7 @@ Partial Public Class frmReportDesigner
                                 drb.Bands.AddRange(New Band() {detailBand, groupHead})
                                 ' Here the new band is nested inside the parent's band instead of
                                 ' sitting at the report's top level.
-                                DirectCast(Report.Bands(parentTable), DetailReportBand).Bands.AddRange(New Band() {drb})
+                                DirectCast(Report.FindControl(parentTable, True), DetailReportBand).Bands.AddRange(New Band() {drb})
                                 ' add the new detail band and its items to the container.
                                 ' this link will allow us to remove the band and all its children later.
                                 Dim host As System.ComponentModel.Design.IDesignerHost = TryCast(DesignPanel.GetService(GetType(IDesignerHost)), IDesignerHost)

@@ -407,8 +407,8 @@ Partial Public Class frmReportDesigner
 		Dim t As TableInfoClass
 		For k As Integer = 0 To TableInfoArray.Length - 1
 			t = New TableInfoClass(TableInfoArray(k))
-			' Table names match without regard to case.
-			If ChildTableName.ToUpper = t.TableName.ToUpper Then
+			' Table and alias names match without regard to case.
+			If ChildTableName.ToUpper = t.TableName.ToUpper OrElse String.Equals(ChildTableName, t.AliasName, StringComparison.OrdinalIgnoreCase) Then
 				Return True
 			End If
 		Next

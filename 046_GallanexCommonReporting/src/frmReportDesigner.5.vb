@@ -173,6 +173,7 @@ Partial Public Class frmReportDesigner
                             ' Cancelling the parent choice drops the table entirely.
                             abort = True
                         End If
+                        attachForm.Dispose()
                 End Select
             Else
                 Dim TableInfoArray As String() = Me.Report.ReportDataSet.Split(TableInfoClass.delimiterTable)
@@ -199,6 +200,7 @@ Partial Public Class frmReportDesigner
                         ' An empty parent falls through to the final abort, and nothing is added.
                         ParentTable = String.Empty
                     End If
+                    attachForm.Dispose()
                 End If
                 ' A table already in the dataset gets a numeric suffix. For example, CONTACT
                 ' becomes CONTACT1.
@@ -210,11 +212,11 @@ Partial Public Class frmReportDesigner
                     ' follows the same rule.
                     If Data.isParentACTEntity(ParentTable) Then
 
-                        AddRelationShipQueryTables(ParentTable, ParentTable + "ID", newTableNameUnique, ParentTable + "ID")
+                        AddRelationShipQueryTables(ParentTable, ParentTable + "ID", newTablename, ParentTable + "ID")
 
                     Else
 
-                        AddRelationShipQueryTables(ParentTable, ParentTable + "ID", newTableNameUnique, "ParentEntityID")
+                        AddRelationShipQueryTables(ParentTable, ParentTable + "ID", newTablename, "ParentEntityID")
 
                     End If
 
@@ -304,10 +306,10 @@ Partial Public Class frmReportDesigner
 
                             ' The path extends the parent band's own DataMember. For example, a
                             ' parent band bound to A.B gives A.B.C for table C. This needs a band
-                            ' named ParentTable directly on the report. Without one, this line
-                            ' throws, and the catch below logs the error after ReportDataSet has
-                            ' already been extended.
-                            DetailReportBand1.DataMember = CType(Me.Report.Bands(ParentTable), DevExpress.XtraReports.UI.DetailReportBand).DataMember + "." + newTableNameUnique
+                            ' named ParentTable somewhere on the report, at any depth. Without one,
+                            ' this line throws, and the catch below logs the error after
+                            ' ReportDataSet has already been extended.
+                            DetailReportBand1.DataMember = CType(Me.Report.FindControl(ParentTable, True), DevExpress.XtraReports.UI.DetailReportBand).DataMember + "." + newTableNameUnique
                             DetailReportBand1.PrintOnEmptyDataSource = False
 
 
@@ -321,7 +323,7 @@ Partial Public Class frmReportDesigner
 
                             DetailReportBand1.Bands.AddRange(New Band() {DetailBand1, GroupHeaderBand1})
                             ' Nest inside the parent's band rather than on the report.
-                            CType(Me.Report.Bands(ParentTable), DevExpress.XtraReports.UI.DetailReportBand).Bands.AddRange(New Band() {DetailReportBand1})
+                            CType(Me.Report.FindControl(ParentTable, True), DevExpress.XtraReports.UI.DetailReportBand).Bands.AddRange(New Band() {DetailReportBand1})
 
 
                             Dim host As System.ComponentModel.Design.IDesignerHost = TryCast(DesignPanel.GetService(GetType(System.ComponentModel.Design.IDesignerHost)), System.ComponentModel.Design.IDesignerHost)
@@ -352,8 +354,8 @@ Partial Public Class frmReportDesigner
  
     End Sub
     ''' <summary>
-    ''' Returns the first of Name, Name1, Name2, … whose name matches no record's TableName,
-    ''' ignoring case. Falls back to the plain name on error.
+    ''' Returns the first of Name, Name1, Name2, … whose name matches no record's TableName or
+    ''' AliasName, ignoring case. Falls back to the plain name on error.
     ''' </summary>
     Private Function getUniqueTablename(ByVal ChildTableName As String, ByVal TableInfoArray As String()) As String
         Try
@@ -375,14 +377,14 @@ Partial Public Class frmReportDesigner
         End Try
     End Function
     ''' <summary>
-    ''' True when any record's TableName equals the name, ignoring case. An empty array gives False.
+    ''' True when any record's TableName or AliasName equals the name, ignoring case. An empty array gives False.
     ''' </summary>
     Private Function tableInDataSet(ByVal ChildTableName As String, ByVal TableInfoArray As String()) As Boolean
 
 
         For x As Integer = 0 To TableInfoArray.Length - 1
             Dim TI As New TableInfoClass(TableInfoArray(x))
-            If Not ChildTableName.ToUpper = TI.TableName.ToUpper Then
+            If Not ChildTableName.ToUpper = TI.TableName.ToUpper AndAlso Not String.Equals(ChildTableName, TI.AliasName, StringComparison.OrdinalIgnoreCase) Then
                 Continue For
             Else
 
