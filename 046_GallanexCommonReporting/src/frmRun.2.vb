@@ -42,7 +42,11 @@ Partial Public Class frmRun
                 s += "</DATASET>" & vbCr & vbCrLf
             End If
             uiQueryStats = New frmQueryStats(s)
-            uiQueryStats.ShowDialog()
+            Try
+                uiQueryStats.ShowDialog()
+            Finally
+                uiQueryStats.Dispose()
+            End Try
         Catch ex As Exception
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "OnDocumentCreated")
         End Try
