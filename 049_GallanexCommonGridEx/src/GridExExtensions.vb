@@ -7,7 +7,7 @@ Module GridExExtensions
         For Each aColumn In sender
             ' Every grid column's name must also be a column in the row's table.
             Total = aRow(aColumn.Name)
-            MsgBox(Total)
+            MsgBox(Convert.ToString(Total))
         Next
 
     End Sub
