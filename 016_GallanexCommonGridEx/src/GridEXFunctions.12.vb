@@ -169,6 +169,7 @@ Partial Public Class GridExFunctions
                             Case ConditionOperator.GreaterThan
                                 If CStr(mCell.Value) > objFormatCondition.Value1 Then
                                     GetConditionFormatStyle = objFormatCondition.FormatStyle
+                                    CellMatched = True
                                 End If
                             Case ConditionOperator.GreaterThanOrEqualTo
                                 If CStr(mCell.Value) >= objFormatCondition.Value1 Then

@@ -266,6 +266,7 @@ Partial Public Class GridExFunctions
                         Case ConditionOperator.Greater
                             If Not CStr(ColumnCell.Value) > CF.Value1 Then Continue For
                             iFormat = CF.FormatStyle
+                            FormatEvaluated = True
                         Case ConditionOperator.GreaterOrEqualTo
                             If Not CStr(ColumnCell.Value) >= CF.Value1 Then Continue For
                             iFormat = CF.FormatStyle
