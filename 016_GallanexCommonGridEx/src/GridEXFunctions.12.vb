@@ -357,15 +357,17 @@ Partial Public Class GridExFunctions
                                 ClassName & "\\" & _
                                 "shell\\open\\" & _
                                 "command", False)
+        If RegistryKey Is Nothing Then Return ""
 
-        ' Reads the default value of the class's shell\open\command key.
-        GetLauncherPath = CStr(RegistryKey.GetValue(""))
-        ' Only the literal %1 placeholder is removed; any quotes or other arguments around it stay
-        ' in the returned text.
-        GetLauncherPath = GetLauncherPath.Replace("%1", "")
-
-        ' The key is closed only after its value has been read and copied into the result.
-        RegistryKey.Close()
+        Try
+            ' Reads the default value of the class's shell\open\command key.
+            GetLauncherPath = CStr(RegistryKey.GetValue("", ""))
+            ' Only the literal %1 placeholder is removed; any quotes or other arguments around it stay
+            ' in the returned text.
+            GetLauncherPath = GetLauncherPath.Replace("%1", "")
+        Finally
+            RegistryKey.Close()
+        End Try
     End Function
 
 
@@ -472,7 +474,7 @@ Partial Public Class GridExFunctions
             ' String.
             Select Case gridColumn.DataTypeCode
                 Case System.TypeCode.Boolean
-                    dataColumn.DataType = GetType(System.Decimal)
+                    dataColumn.DataType = GetType(System.Boolean)
                 Case System.TypeCode.Byte
                     dataColumn.DataType = GetType(System.Byte)
                 Case System.TypeCode.DateTime
@@ -486,9 +488,10 @@ Partial Public Class GridExFunctions
                 Case System.TypeCode.Empty
                     dataColumn.DataType = GetType(System.String)
                 Case System.TypeCode.Int16, _
-                System.TypeCode.Int32, _
-                System.TypeCode.Int64
+                System.TypeCode.Int32
                     dataColumn.DataType = GetType(System.Int32)
+                Case System.TypeCode.Int64
+                    dataColumn.DataType = GetType(System.Int64)
                 Case System.TypeCode.Object
                     dataColumn.DataType = GetType(System.Object)
                 Case System.TypeCode.SByte
@@ -497,10 +500,12 @@ Partial Public Class GridExFunctions
                     dataColumn.DataType = GetType(System.Single)
                 Case System.TypeCode.String
                     dataColumn.DataType = GetType(System.String)
-                Case System.TypeCode.UInt16, _
-                System.TypeCode.UInt32, _
-                System.TypeCode.UInt64
+                Case System.TypeCode.UInt16
                     dataColumn.DataType = GetType(System.Int32)
+                Case System.TypeCode.UInt32
+                    dataColumn.DataType = GetType(System.UInt32)
+                Case System.TypeCode.UInt64
+                    dataColumn.DataType = GetType(System.UInt64)
             End Select
 
 

@@ -87,9 +87,13 @@ Partial Public Class GridExFunctions
     Public Shared Function GetLauncherPath(ByVal ClassName As String) As String
         Dim LauncherPath As String
         Dim Key As RegistryKey = Registry.ClassesRoot.OpenSubKey(ClassName & "\\shell\\open\\command", False)
-        LauncherPath = CStr(Key.GetValue(""))
-        LauncherPath = LauncherPath.Replace("%1", "")
-        Key.Close()
+        If Key Is Nothing Then Return ""
+        Try
+            LauncherPath = CStr(Key.GetValue("", ""))
+            LauncherPath = LauncherPath.Replace("%1", "")
+        Finally
+            Key.Close()
+        End Try
         Return LauncherPath
     End Function
 
@@ -209,7 +213,7 @@ Partial Public Class GridExFunctions
             ' String.
             Select Case gridColumn.DataTypeCode
                 Case TypeCode.Boolean
-                    dc.DataType = GetType(Decimal)
+                    dc.DataType = GetType(Boolean)
                 Case TypeCode.Byte
                     dc.DataType = GetType(Byte)
                 Case TypeCode.DateTime
@@ -222,9 +226,11 @@ Partial Public Class GridExFunctions
                     dc.DataType = GetType(Double)
                 Case TypeCode.Empty
                     dc.DataType = GetType(String)
-                ' Every integer width, signed or unsigned, becomes Integer (Int32).
-                Case TypeCode.Int16, TypeCode.Int32, TypeCode.Int64
+                ' Integer widths map to a type wide enough for their values.
+                Case TypeCode.Int16, TypeCode.Int32
                     dc.DataType = GetType(Integer)
+                Case TypeCode.Int64
+                    dc.DataType = GetType(Long)
                 Case TypeCode.Object
                     dc.DataType = GetType(Object)
                 Case TypeCode.SByte
@@ -233,8 +239,12 @@ Partial Public Class GridExFunctions
                     dc.DataType = GetType(Single)
                 Case TypeCode.String
                     dc.DataType = GetType(String)
-                Case TypeCode.UInt16, TypeCode.UInt32, TypeCode.UInt64
+                Case TypeCode.UInt16
                     dc.DataType = GetType(Integer)
+                Case TypeCode.UInt32
+                    dc.DataType = GetType(UInteger)
+                Case TypeCode.UInt64
+                    dc.DataType = GetType(ULong)
             End Select
             dt.Columns.Add(dc)
             Return True
@@ -458,12 +468,16 @@ Partial Public Class GridExFunctions
                 RetVal = RetVal & Chr(34)
             End If
 
+            ' The text is HTML-encoded, except the "&nbsp;" that the style helpers pass for an
+            ' empty cell.
+            Dim CellText As String = IIf(InnerText = "&nbsp;", InnerText, System.Web.HttpUtility.HtmlEncode(InnerText))
+
             ' The match on "LEFT" is exact and case-sensitive. x:str tells Excel to read the
             ' cell as text, so values such as leading-zero codes keep their form.
             If Align = "LEFT" Then
-                RetVal = RetVal & " x:str>" & InnerText & "</TD>" & vbCrLf
+                RetVal = RetVal & " x:str>" & CellText & "</TD>" & vbCrLf
             Else
-                RetVal = RetVal & ">" & InnerText & "</TD>" & vbCrLf
+                RetVal = RetVal & ">" & CellText & "</TD>" & vbCrLf
             End If
 
             Return RetVal

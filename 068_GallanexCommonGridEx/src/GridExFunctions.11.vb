@@ -258,12 +258,16 @@ Partial Public Class GridExFunctions
                 tmpStr = tmpStr & """"
             End If
 
+            ' The text is HTML-encoded, except the "&nbsp;" that the style helpers pass for an
+            ' empty cell.
+            Dim cellText As String = If(InnerText = "&nbsp;", InnerText, System.Web.HttpUtility.HtmlEncode(InnerText))
+
             ' x:str makes Excel keep the cell as text when it reads the HTML. It is added only
             ' when Align is exactly "LEFT", compared case-sensitively.
             If Align = "LEFT" Then
-                tmpStr = tmpStr & " x:str>" & InnerText & "</TD>" & vbCrLf
+                tmpStr = tmpStr & " x:str>" & cellText & "</TD>" & vbCrLf
             Else
-                tmpStr = tmpStr & ">" & InnerText & "</TD>" & vbCrLf
+                tmpStr = tmpStr & ">" & cellText & "</TD>" & vbCrLf
             End If
 
             Return tmpStr
@@ -273,8 +277,9 @@ Partial Public Class GridExFunctions
     End Class
 
     ''' <summary>
-    ''' Reads the default value of the class's shell\open\command key. ClassName must name a class
-    ''' with such a key. Only the %1 placeholder is removed; any quotes and other arguments stay.
+    ''' Reads the default value of the class's shell\open\command key, or gives an empty string
+    ''' when there is no such key. Only the %1 placeholder is removed; any quotes and other
+    ''' arguments stay.
     ''' </summary>
     Public Shared Function GetLauncherPath(ClassName As String) As String
 
@@ -284,12 +289,15 @@ Partial Public Class GridExFunctions
         Dim RetPath As String
         'Opens the registry key.
         Dim rk1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(keyString, False)
+        If rk1 Is Nothing Then Return ""
 
-        RetPath = rk1.GetValue("")
+        Try
+            RetPath = rk1.GetValue("", "")
 
-        RetPath = RetPath.Replace("%1", "")
-
-        rk1.Close()
+            RetPath = RetPath.Replace("%1", "")
+        Finally
+            rk1.Close()
+        End Try
 
         Return RetPath
 
@@ -515,8 +523,7 @@ Partial Public Class GridExFunctions
             Dim dc As New System.Data.DataColumn(gridColumn.DataMember)
 
             Select Case gridColumn.DataTypeCode
-                ' Boolean grid columns become Decimal data columns.
-                Case TypeCode.Boolean : dc.DataType = GetType(Decimal)
+                Case TypeCode.Boolean : dc.DataType = GetType(Boolean)
                 Case TypeCode.Byte : dc.DataType = GetType(Byte)
                 ' Char and unlisted codes keep the DataColumn default type, String.
                 Case TypeCode.Char
@@ -525,14 +532,16 @@ Partial Public Class GridExFunctions
                 Case TypeCode.Decimal : dc.DataType = GetType(Decimal)
                 Case TypeCode.Double : dc.DataType = GetType(Double)
                 Case TypeCode.Empty : dc.DataType = GetType(String)
-                ' Int64, UInt32 and UInt64 also map to Integer (Int32), so values outside the
-                ' Int32 range cannot be stored in the column.
-                Case TypeCode.Int16, TypeCode.Int32, TypeCode.Int64 : dc.DataType = GetType(Integer)
+                ' Each integer width maps to a type wide enough for its values.
+                Case TypeCode.Int16, TypeCode.Int32 : dc.DataType = GetType(Integer)
+                Case TypeCode.Int64 : dc.DataType = GetType(Long)
                 Case TypeCode.Object : dc.DataType = GetType(Object)
                 Case TypeCode.SByte : dc.DataType = GetType(SByte)
                 Case TypeCode.Single : dc.DataType = GetType(Single)
                 Case TypeCode.String : dc.DataType = GetType(String)
-                Case TypeCode.UInt16, TypeCode.UInt32, TypeCode.UInt64 : dc.DataType = GetType(Integer)
+                Case TypeCode.UInt16 : dc.DataType = GetType(Integer)
+                Case TypeCode.UInt32 : dc.DataType = GetType(UInteger)
+                Case TypeCode.UInt64 : dc.DataType = GetType(ULong)
 
                 Case Else
             End Select
