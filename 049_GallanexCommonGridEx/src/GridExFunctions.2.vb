@@ -440,7 +440,7 @@ Partial Public Class GridExFunctions
                                     c.Tag = CustomSubEntity.GetFieldDescriptorByANYString(c.DataMember, dem)
 
                                     ''Handle missing Entity Manager key
-                                    If c.Tag Is Nothing And c.DataMember.ToUpper = sCustEntity.ToUpper & " " & sCustEntity.ToUpper & "ID" Then
+                                    If c.Tag Is Nothing And c.DataMember.ToUpper = dem.ManagedEntity.Name.ToUpper & " " & dem.ManagedEntity.Name.ToUpper & "ID" Then
                                         ' A custom record's ID column gets a built numeric
                                         ' descriptor and skips the format and hide rules. For
                                         ' example, the entity name PROJECT gives "PROJECT

@@ -315,11 +315,11 @@ Partial Public Class GridExFunctions
                                 mEntityManager = GetEntityManager(HostFramework, ACTData.GALLANEX_EXTENDED_ACTIVITY)
                                 If Not mEntityManager Is Nothing Then
                                     mGridColumn.Tag = GetFieldDescriptorByANYString(mGridColumn.DataMember, mEntityManager)
-                                    ' The ID column name is built from EntityName; for example,
-                                    ' "Project" gives "PROJECT PROJECTID". The hand-built
-                                    ' descriptor uses the upper-cased DataMember for both of its
-                                    ' names.
-                                    If mGridColumn.Tag Is Nothing And mGridColumn.DataMember.ToUpper = EntityName.ToUpper & " " & EntityName.ToUpper & "ID" Then
+                                    ' The ID column name is built from the extended activity
+                                    ' entity's name; for example, "Project" gives "PROJECT
+                                    ' PROJECTID". The hand-built descriptor uses the upper-cased
+                                    ' DataMember for both of its names.
+                                    If mGridColumn.Tag Is Nothing And mGridColumn.DataMember.ToUpper = mEntityManager.ManagedEntity.Name.ToUpper & " " & mEntityManager.ManagedEntity.Name.ToUpper & "ID" Then
                                         mGridColumn.Tag = New FieldDescriptor(mGridColumn.DataMember.ToUpper, mGridColumn.DataMember.ToUpper, RecordType.ID, FieldDataType.Integer)
                                     Else
                                         If Not mGridColumn.Tag Is Nothing Then
