@@ -74,10 +74,11 @@ Partial Public Class GridExFunctions
             If File.Exists(LayoutName) Then File.Delete(LayoutName)
 
             myFileStream = New FileStream(LayoutName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-            mGridEx.SaveLayoutFile(myFileStream)
-
-
-            myFileStream.Close()
+            Try
+                mGridEx.SaveLayoutFile(myFileStream)
+            Finally
+                myFileStream.Close()
+            End Try
             myFileStream = Nothing
 
             mGridEx.RootTable.FilterCondition = tempFilter
@@ -234,6 +235,7 @@ Partial Public Class GridExFunctions
                 ' returns.
                 column.WordWrap = True
             End If
+            frmGridSelectcolumnEdit.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "EditColumnsDetails")

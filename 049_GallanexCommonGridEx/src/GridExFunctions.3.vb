@@ -163,8 +163,11 @@ Partial Public Class GridExFunctions
 
             ms = New IO.FileStream(LayoutName, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
 
-            mGridEx.SaveLayoutFile(ms)
-            ms.Close()
+            Try
+                mGridEx.SaveLayoutFile(ms)
+            Finally
+                ms.Close()
+            End Try
             ms = Nothing
 
             mGridEx.RootTable.FilterCondition = fl
@@ -237,7 +240,7 @@ Partial Public Class GridExFunctions
     ''' </summary>
     Public Shared Sub GridExColumnEdit(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal sACTDatabasesTypes As ACTTableName, ByVal sEntityName As String, ByVal column As Janus.Windows.GridEX.GridEXColumn)
         Try
-            Dim frm As New Gallanex.Common.Views.frmSelectColumnEdit(HostApplication, HostFramework, column)
+            Using frm As New Gallanex.Common.Views.frmSelectColumnEdit(HostApplication, HostFramework, column)
             frm.SetValues(column, sEntityName)
             If frm.ShowDialog() = DialogResult.OK Then
 
@@ -281,6 +284,7 @@ Partial Public Class GridExFunctions
                 column.WordWrap = True
                 column.BoundImageSize = frm.GetBoundImageSize
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "EditColumnsDetails")
         End Try
