@@ -37,19 +37,19 @@ Partial Public Class GridExFunctions
                 'Apply sub-sorting, if relevant
                 If mGrid.RootTable.SortKeys.Count >= 2 Then
                     If mGrid.RootTable.SortKeys(1).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(mGrid.RootTable.SortKeys(1).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(mGrid.RootTable.SortKeys(1).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(mGrid.RootTable.SortKeys(1).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If
                 If mGrid.RootTable.SortKeys.Count >= 3 Then
                     If mGrid.RootTable.SortKeys(2).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(mGrid.RootTable.SortKeys(2).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(mGrid.RootTable.SortKeys(2).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(mGrid.RootTable.SortKeys(2).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If
                 If mGrid.RootTable.SortKeys.Count >= 4 Then
                     If mGrid.RootTable.SortKeys(3).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(mGrid.RootTable.SortKeys(3).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(mGrid.RootTable.SortKeys(3).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(mGrid.RootTable.SortKeys(3).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If
@@ -86,19 +86,19 @@ Partial Public Class GridExFunctions
                 'Apply sub-sorting, if relevant
                 If SortKeysList.Count >= 2 Then
                     If SortKeysList(1).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(SortKeysList(1).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(SortKeysList(1).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(SortKeysList(1).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If
                 If SortKeysList.Count >= 3 Then
                     If SortKeysList(2).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(SortKeysList(2).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(SortKeysList(2).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(SortKeysList(2).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If
                 If SortKeysList.Count >= 4 Then
                     If SortKeysList(3).Column.DataMember <> String.Empty Then
-                        Sort += "," + "[" + Replace(SortKeysList(3).Column.DataMember, "]", "]]") + "]" + _
+                        Sort += IIf(Sort = String.Empty, "", ",") + "[" + Replace(SortKeysList(3).Column.DataMember, "]", "]]") + "]" + _
                                 IIf(SortKeysList(3).SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, " ASC ", " DESC ")
                     End If
                 End If

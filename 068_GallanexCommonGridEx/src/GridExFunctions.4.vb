@@ -591,17 +591,17 @@ If (mGrid.RootTable IsNot Nothing) Then
 	End If
 	If (mGrid.RootTable.SortKeys.Count >= 2) Then
 		If mGrid.RootTable.SortKeys.Item(1).Column.DataMember <> String.Empty Then
-			template += ",[" & mGrid.RootTable.SortKeys.Item(1).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(1).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
+			template += CStr(IIf(template = String.Empty, "", ",")) & "[" & mGrid.RootTable.SortKeys.Item(1).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(1).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
 		End If
 	End If
 	If (mGrid.RootTable.SortKeys.Count >= 3) Then
 		If mGrid.RootTable.SortKeys.Item(2).Column.DataMember <> String.Empty Then
-			template += ",[" & mGrid.RootTable.SortKeys.Item(2).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(2).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
+			template += CStr(IIf(template = String.Empty, "", ",")) & "[" & mGrid.RootTable.SortKeys.Item(2).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(2).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
 		End If
 	End If
 	If (mGrid.RootTable.SortKeys.Count >= 4) Then
 		If mGrid.RootTable.SortKeys.Item(3).Column.DataMember <> String.Empty Then
-			template += ",[" & mGrid.RootTable.SortKeys.Item(3).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(3).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
+			template += CStr(IIf(template = String.Empty, "", ",")) & "[" & mGrid.RootTable.SortKeys.Item(3).Column.DataMember & "]" + CStr(IIf(mGrid.RootTable.SortKeys.Item(3).SortOrder = SortOrder.Ascending, " ASC ", " DESC "))
 		End If
 	End If
 End If
