@@ -154,7 +154,7 @@ Partial Public Class GridExFunctions
 
             ' Write spacer after header
             HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=2 BGCOLOR=#FFFFFF></TD>{1}{2}{2}{2}</TR>{1}", _
-                        TotalVisibleColumnCount + tbl.Groups.Count() - 1, vbCrLf, vbTab))
+                        TotalVisibleColumnCount + tbl.Groups.Count(), vbCrLf, vbTab))
 
         End If
 
@@ -195,9 +195,8 @@ Partial Public Class GridExFunctions
                             ' Write out immediate parent group
                             HTMLStream.Append(GetGroupStyle(Row.Group, "&nbsp;", True, True).HTMLOutput)
 
-                            ' Write out spacer following header
-                            HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}{2}{2}{2}</TR>{1}", _
-                             TotalVisibleColumnCount + Row.Table.Groups.Count() - 1, vbCrLf, vbTab))
+                            ' Write out the caption, across the deeper groups and the visible columns
+                            HTMLStream.Append(GetGroupStyle(Row.Group, Row.Group.HeaderCaption & ": " & Row.GroupCaption, False, False, CInt(Row.Table.Groups.Count - Row.Group.Index - 1 + TotalVisibleColumnCount)).HTMLOutput)
 
                             HTMLStream.Append(CloseRow)
 
@@ -337,7 +336,7 @@ Partial Public Class GridExFunctions
 
                             ' Write Group Header Visibility Spacer
                             HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}{2}{2}{2}</TR>{1}", _
-                                                        TotalVisibleColumnCount + Row.Table.Groups.Count() - 1, vbCrLf, vbTab))
+                                                        TotalVisibleColumnCount + Row.Table.Groups.Count(), vbCrLf, vbTab))
 
                             ' Loop round each column set row 
                             For gx = 0 To Row.Table.ColumnSetRowCount - 1

@@ -10,8 +10,8 @@ Partial Public Class GridExFunctions
 #Region " ExportToHTML "
 
   ''' <summary>
-  ''' Returns the path that was written. Returns String.Empty on cancel or on a build or write
-  ''' failure, and the text "False" if an existing OutputFile cannot be deleted.
+  ''' Returns the path that was written. Returns String.Empty on cancel, on a build or write
+  ''' failure, or if an existing OutputFile cannot be deleted.
   ''' </summary>
   Public Shared Function ExportToHTML(ByRef Grid As Janus.Windows.GridEX.GridEX, Optional ByVal OutputFile As String = Nothing) As String
 
@@ -22,7 +22,7 @@ Partial Public Class GridExFunctions
       End If
     Catch ex As Exception
       LogError.Write(ex, "")
-      Return CStr(False)
+      Return String.Empty
     End Try
 
     Try

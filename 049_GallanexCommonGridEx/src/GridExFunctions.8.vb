@@ -24,7 +24,7 @@ Partial Public Class GridExFunctions
             End If
         Catch ex As Exception
             LogError.Write(ex, "")
-            Return False
+            Return String.Empty
         End Try
 
         Try
@@ -390,7 +390,7 @@ Partial Public Class GridExFunctions
 
             Next
             ' Insert a blank line.
-            HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=2 BGCOLOR=#FFFFFF></TD>{1}{2}{2}{2}</TR>{1}", VisColCount + tbl.Groups.Count - 1, Constants.vbNewLine, vbTab))
+            HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=2 BGCOLOR=#FFFFFF></TD>{1}{2}{2}{2}</TR>{1}", VisColCount + tbl.Groups.Count, Constants.vbNewLine, vbTab))
 
         End If
 
@@ -417,12 +417,12 @@ Partial Public Class GridExFunctions
                     HTMLStream.Append(GetGroupStyle(row.Group, "&nbsp;", True, True, 1).HTMLOutput)
 
 
-                    HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}{2}{2}{2}</TR>{1}", VisColCount + row.Table.Groups.Count - 1, Constants.vbNewLine, vbTab))
+                    HTMLStream.Append(GetGroupStyle(row.Group, row.Group.HeaderCaption & ": " & row.GroupCaption, False, False, (row.Table.Groups.Count - row.Group.Index - 1) + VisColCount).HTMLOutput)
 
                     HTMLStream.Append(CloseRow)
                 ElseIf row.RowType = RowType.Record Then
                     'Record
-                    For r = 0 To set1.Table.ColumnSetRowCount - 1
+                    For r = 0 To row.Table.ColumnSetRowCount - 1
                         HTMLStream.Append(OpenRow)
                         For Each group In row.Table.Groups
                             HTMLStream.Append(GetGroupStyle(group, "&nbsp;", True, False, 1).HTMLOutput)
@@ -466,7 +466,7 @@ Partial Public Class GridExFunctions
 
                 ElseIf row.RowType = RowType.GroupFooter Then
                     'Group Total
-                    For r = 0 To set1.Table.ColumnSetRowCount - 1
+                    For r = 0 To row.Table.ColumnSetRowCount - 1
                         HTMLStream.Append(OpenRow)
                         For Each group In row.Table.Groups
                             If group.Index <= row.Group.Index Then
@@ -510,10 +510,10 @@ Partial Public Class GridExFunctions
                 ElseIf row.RowType = RowType.TotalRow Then
                     ' Total.
                     ' Insert a blank line.
-                    HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}{2}{2}{2}</TR>{1}", VisColCount + row.Table.Groups.Count - 1, Constants.vbNewLine, vbTab))
+                    HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}{2}{2}{2}</TR>{1}", VisColCount + row.Table.Groups.Count, Constants.vbNewLine, vbTab))
 
                     ' Totals lines.
-                    For r = 0 To set1.Table.ColumnSetRowCount - 1
+                    For r = 0 To row.Table.ColumnSetRowCount - 1
                         FirstCol = True
                         HTMLStream.Append(OpenRow)
 

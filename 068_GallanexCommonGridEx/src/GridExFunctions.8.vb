@@ -231,9 +231,7 @@ Partial Public Class GridExFunctions
             If System.IO.File.Exists(OutputFile) Then System.IO.File.Delete(OutputFile)
         Catch ex As Exception
             LogError.Write(ex, "")
-            ' This path returns the text "False", not an empty string, so callers that test for
-            ' empty will not catch it.
-            Return CStr(False)
+            Return String.Empty
         End Try
         Try
 

@@ -81,11 +81,11 @@ Partial Public Class GridExFunctions
             Next
 
             ' Thin white separator row under the headers. Its COLSPAN is the visible columns plus
-            ' groups minus one, so 5 columns and 2 groups give 6.
+            ' groups, so 5 columns and 2 groups give 7, the cells of a record row.
             HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}" & _
                                    "{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=2 BGCOLOR=#FFFFFF></TD>{1}" & _
                                    "{2}{2}{2}</TR>{1}", _
-                                   nVisibleColumnCount + tbl.Groups.Count - 1, _
+                                   nVisibleColumnCount + tbl.Groups.Count, _
                                    vbCrLf, vbTab))
         End If
         'PAINT GRID CONTENTS-----------------------------------------------------------------------------------
@@ -105,16 +105,14 @@ Partial Public Class GridExFunctions
                                 End If
                             Next
                             HTMLStream.Append(GetGroupStyle(row.Group, "&nbsp;", True, True).HTMLOutput)
-                            HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}" & _
-                                                           "{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}" & _
-                                                           "{2}{2}{2}</TR>{1}", _
-                                                           nVisibleColumnCount + row.Table.Groups.Count - 1, _
-                                                           vbCrLf, vbTab))
+                            ' The caption spans the deeper groups and the visible columns, as in
+                            ' the plain layout.
+                            HTMLStream.Append(GetGroupStyle(row.Group, row.Group.HeaderCaption & ": " & row.GroupCaption, False, False, row.Table.Groups.Count - row.Group.Index - 1 + nVisibleColumnCount).HTMLOutput)
                             HTMLStream.Append(CloseRow)
                         Case RowType.Record 'RECORD
                             ' Each record becomes ColumnSetRowCount HTML rows, one per column-set
                             ' row.
-                            For r = 0 To f.Table.ColumnSetRowCount - 1
+                            For r = 0 To row.Table.ColumnSetRowCount - 1
                                 HTMLStream.Append(OpenRow)
                                 ' Every record row starts with one blank cell per group, so the
                                 ' data lines up under the widened first header cell.
@@ -154,7 +152,7 @@ Partial Public Class GridExFunctions
                                 HTMLStream.Append(CloseRow)
                             End If
                         Case RowType.GroupFooter ' GROUP TOTALS
-                            For r = 0 To f.Table.ColumnSetRowCount - 1
+                            For r = 0 To row.Table.ColumnSetRowCount - 1
                                 HTMLStream.Append(OpenRow)
                                 For Each grp In row.Table.Groups
                                     ' Groups nested deeper than this footer's group get empty
@@ -198,9 +196,9 @@ Partial Public Class GridExFunctions
                             HTMLStream.Append(String.Format("{2}{2}{2}<TR>{1}" & _
                                                   "{2}{2}{2}{2}<TD COLSPAN={0} HEIGHT=4 BGCOLOR=#C0C0C0></TD>{1}" & _
                                                   "{2}{2}{2}</TR>{1}", _
-                                                  nVisibleColumnCount + row.Table.Groups.Count - 1, _
+                                                  nVisibleColumnCount + row.Table.Groups.Count, _
                                                   vbCrLf, vbTab))
-                            For r = 0 To f.Table.ColumnSetRowCount - 1
+                            For r = 0 To row.Table.ColumnSetRowCount - 1
                                 ' Total rows emit no group indent cells, so fc is reset for each
                                 ' HTML row. That lets the first total cell in every row absorb the
                                 ' group columns.
