@@ -61,8 +61,8 @@ Partial Public Class GridExFunctions
                                                   ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), _
                                                   ByVal VirtualMode As Boolean)
         ' The style defaults to ImpactV5 here, so every overload that takes no style ends up with
-        ' ImpactV5. Virtual mode is passed on as False.
-        GridExLoadLayouts(LayoutFileName, LayoutNameFactory, mGridEx, HostFramework, sDataMembers, ACTDatabasesType, EntityManager, False, DefaultStyleType.ImpactV5)
+        ' ImpactV5. Virtual mode is passed on as given.
+        GridExLoadLayouts(LayoutFileName, LayoutNameFactory, mGridEx, HostFramework, sDataMembers, ACTDatabasesType, EntityManager, VirtualMode, DefaultStyleType.ImpactV5)
     End Sub
 
 End Class

@@ -77,7 +77,7 @@ Partial Public Class GridExFunctions
     End Sub
     Public Shared Sub GridExLoadLayouts(ByVal LayoutFileName As String, ByVal LayoutNameFactory As String, ByVal mGridEx As Janus.Windows.GridEX.GridEX, ByVal HostFramework As ActFramework, ByVal sDataMembers As String, ByVal ACTDatabasesType As Object, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal VirtualMode As Boolean)
         ' This overload always applies the ImpactV5 style.
-        GridExLoadLayouts(LayoutFileName, LayoutNameFactory, mGridEx, HostFramework, sDataMembers, ACTDatabasesType, EntityManager, False, DefaultStyleType.ImpactV5)
+        GridExLoadLayouts(LayoutFileName, LayoutNameFactory, mGridEx, HostFramework, sDataMembers, ACTDatabasesType, EntityManager, VirtualMode, DefaultStyleType.ImpactV5)
     End Sub
 
     Public Shared Sub GridExLoadLayouts(ByVal LayoutFileName As String, ByVal LayoutNameFactory As String, ByVal mGridEx As Janus.Windows.GridEX.GridEX, ByVal HostFramework As ActFramework, ByVal sDataMembers As String, ByVal ACTDatabasesType As Object, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal VirtualMode As Boolean, ByVal DefaultStyleType As DefaultStyleType)
