@@ -8,9 +8,10 @@ Public Class PanelFunctions
 
         Try
 
-            Dim MyStream As New System.IO.FileStream(LayoutFileName, IO.FileMode.Create)
-            PanelManager.SaveLayoutFile(MyStream)
-            MyStream.Close()
+            Using MyStream As New System.IO.FileStream(LayoutFileName, IO.FileMode.Create)
+                PanelManager.SaveLayoutFile(MyStream)
+                MyStream.Close()
+            End Using
         Catch ex As Exception
             Utilities.LogError.Write(ex, "PanelSaveLayouts-" & LayoutFileName)
         End Try
@@ -28,7 +29,7 @@ Public Class PanelFunctions
         ' Does this file exist
         If System.IO.File.Exists(LayoutPath) Then
 
-            Dim MyStream As System.IO.FileStream
+            Dim MyStream As System.IO.FileStream = Nothing
             Try
 
                 MyStream = New System.IO.FileStream(LayoutPath, System.IO.FileMode.Open)
@@ -36,6 +37,10 @@ Public Class PanelFunctions
                 MyStream.Close()
             Catch ex As Exception
                 Utilities.LogError.Write(ex, "PanelLoadLayouts-" & LayoutPath)
+            Finally
+                If MyStream IsNot Nothing Then
+                    MyStream.Close()
+                End If
             End Try
 
 

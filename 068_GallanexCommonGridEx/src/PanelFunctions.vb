@@ -30,9 +30,9 @@ Public Class PanelFunctions
 
             If fileIssue Then
                 ' FileMode.Create truncates an existing layout file before writing.
-                Dim mLayoutStream As New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create)
-                PanelManager.SaveLayoutFile(mLayoutStream)
-                mLayoutStream.Close()
+                Using mLayoutStream As New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create)
+                    PanelManager.SaveLayoutFile(mLayoutStream)
+                End Using
 
             End If
 
@@ -52,13 +52,14 @@ Public Class PanelFunctions
         LayoutFileName = LayoutName
 
         If System.IO.File.Exists(LayoutFileName) Then
-            Dim mLayoutStream As FileStream
+            Dim mLayoutStream As FileStream = Nothing
             Try
                 mLayoutStream = New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Open)
                 PanelManager.LoadLayoutFile(mLayoutStream)
-                mLayoutStream.Close()
             Catch ex As Exception
                 LogError.Write(ex, "PanelLoadLayouts-" & LayoutFileName)
+            Finally
+                If mLayoutStream IsNot Nothing Then mLayoutStream.Close()
             End Try
         Else
             Try
