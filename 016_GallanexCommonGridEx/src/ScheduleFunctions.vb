@@ -247,6 +247,7 @@ Public Class ScheduleFunctions
             nRowPostion = nRowPostion + 1
 
             oForm.ProgressBar1.PerformStep()
+            nCurrentMonth = 0
             PopulateWeek(Schedule, 0, 1, sFontName, sFontSize, lShowTime, oForm)
 
             ' Fills the progress bar up to its Maximum before closing, however many steps the work
@@ -259,6 +260,7 @@ Public Class ScheduleFunctions
             oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             oExcel.ActiveWindow.SelectedSheets.PrintPreview()
         Catch ex As Exception
+            If oForm IsNot Nothing Then oForm.Close()
             ' Unlike the other export methods, errors here are passed on to the caller instead of
             ' being logged.
             Throw ex
@@ -309,6 +311,7 @@ Public Class ScheduleFunctions
             Next
             nRowPostion = nRowPostion + 1
             oForm.ProgressBar1.PerformStep()
+            nCurrentMonth = 0
             PopulateWeek(Schedule, 0, nTotalWorkWeekDays, sFontName, sFontSize, lShowTime, oForm)
             Do While oForm.ProgressBar1.Value < oForm.ProgressBar1.Maximum
                 oForm.ProgressBar1.PerformStep()
@@ -320,6 +323,7 @@ Public Class ScheduleFunctions
             oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             oExcel.ActiveWindow.SelectedSheets.PrintPreview()
         Catch ex As Exception
+            If oForm IsNot Nothing Then oForm.Close()
             LogError.Write(ex, "PrintPreviewWorkWeek")
         End Try
     End Sub
@@ -377,6 +381,7 @@ Public Class ScheduleFunctions
             Next
             nRowPostion = nRowPostion + 1
             oForm.ProgressBar1.PerformStep()
+            nCurrentMonth = 0
             PopulateWeek(Schedule, 0, 7, sFontName, sFontSize, lShowTime, oForm)
             Do While oForm.ProgressBar1.Value < oForm.ProgressBar1.Maximum
                 oForm.ProgressBar1.PerformStep()
@@ -388,6 +393,7 @@ Public Class ScheduleFunctions
             oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             oExcel.ActiveWindow.SelectedSheets.PrintPreview()
         Catch ex As Exception
+            If oForm IsNot Nothing Then oForm.Close()
             LogError.Write(ex, "PrintPreviewWeek")
         End Try
     End Sub
@@ -436,6 +442,7 @@ Public Class ScheduleFunctions
             nRowPostion = nRowPostion + 1
             ' Each week starts at the row where the previous one ended, because PopulateWeek
             ' leaves nRowPostion just past its last row.
+            nCurrentMonth = 0
             For w As Integer = 0 To Schedule.Weeks - 1
                 oForm.ProgressBar1.PerformStep()
                 PopulateWeek(Schedule, w, 7, sFontName, sFontSize, lShowTime, oForm)
@@ -452,6 +459,7 @@ Public Class ScheduleFunctions
             oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
             oExcel.ActiveWindow.SelectedSheets.PrintPreview()
         Catch ex As Exception
+            If oForm IsNot Nothing Then oForm.Close()
             LogError.Write(ex, "PrintPreviewMonth")
         End Try
     End Sub
@@ -488,9 +496,10 @@ Public Class ScheduleFunctions
                 '   Populate Monday thru Sunday
                 For xDayHeader = 0 To nNumberOfDaysinWeek - 1
                     oExcel.Workbooks.Application.Range(Chr(nColumnPostion + xDayHeader).ToString & nRowPostion.ToString).Select()
-                    ' nCurrentMonth is shared and no export method resets it, so it carries over
-                    ' between calls. The month name is written only on the first date of a new
-                    ' month, for example "March 28", with an apostrophe so Excel keeps it as text.
+                    ' nCurrentMonth is shared; each export resets it before its first week, so it
+                    ' carries over only between the weeks of one export. The month name is written
+                    ' only on the first date of a new month, for example "March 28", with an
+                    ' apostrophe so Excel keeps it as text.
                     ' Other dates show only the day number and get the heading border.
                     If nCurrentMonth <> Schedule.Dates(xDayHeader + WeekCounter * 7).Month Then
                         nCurrentMonth = Schedule.Dates(xDayHeader + WeekCounter * 7).Month
@@ -715,11 +724,11 @@ Public Class ScheduleFunctions
                         End Try
 
                         Try
-                            ' Regular text starts right after the time, at the separating space.
+                            ' Regular text starts after the time and its separating space.
                             ' With no time shown it starts at character 1 and covers the whole
                             ' text. Strikethrough is set on both parts, so a completed activity is
                             ' struck through entirely.
-                            With oExcel.Workbooks.Application.ActiveCell.Characters(Start:=sTime.Length + 1, Length:=sText.Length).Font
+                            With oExcel.Workbooks.Application.ActiveCell.Characters(Start:=If(sTime.Length > 0, sTime.Length + 2, 1), Length:=sText.Length).Font
                                 .Name = sFormatFontName
                                 .FontStyle = "Regular"
                                 .Size = xFormatFontSize
@@ -756,8 +765,8 @@ Public Class ScheduleFunctions
                             LogError.Write(ex, "PopulateWeek:NumberFormat_TextWrap")
                         End Try
                         Try
-                            If Schedule.Dates(0).DayOfWeek <> DayOfWeek.Saturday Or Schedule.Dates(0).DayOfWeek <> DayOfWeek.Sunday Then
-                                oExcel.Workbooks.Application.ActiveCell.Interior.ColorIndex = -1
+                            If Schedule.Dates(xNumberDayInWeek + WeekCounter * 7).DayOfWeek <> DayOfWeek.Saturday And Schedule.Dates(xNumberDayInWeek + WeekCounter * 7).DayOfWeek <> DayOfWeek.Sunday Then
+                                oExcel.Workbooks.Application.ActiveCell.Interior.ColorIndex = Microsoft.Office.Interop.Excel.XlColorIndex.xlColorIndexNone
                             End If
                         Catch ex As Exception
                             LogError.Write(ex, "PopulateWeek:Colorize_Weekends")

@@ -26,8 +26,8 @@ Public Class ScheduleFunctions
   Public Shared nRowPostion As Integer = 0
   Public Shared xDayHeader As Integer = 0
   ''' <summary>
-  ''' Month of the last date header written. It is kept across calls and is only ever set in
-  ''' PopulateWeek.
+  ''' Month of the last date header written. It is kept across the weeks of one export and is
+  ''' cleared by each export before its first week.
   ''' </summary>
   Public Shared nCurrentMonth As Integer = 0
 
@@ -247,6 +247,7 @@ Public Class ScheduleFunctions
       nRowPostion += 1
       frmProgressBar.ProgressBar1.PerformStep()
       ' One week block of a single day, taken from the first date.
+      nCurrentMonth = 0
       PopulateWeek(Schedule, 0, 1, sFontName, sFontSize, lShowTime, frmProgressBar)
       ' Fills the bar to its maximum before closing, so it ends full however many steps were
       ' taken.
@@ -258,6 +259,7 @@ Public Class ScheduleFunctions
       oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
       oExcel.ActiveWindow.SelectedSheets.PrintPreview()
     Catch ex As Exception
+      If frmProgressBar IsNot Nothing Then frmProgressBar.Close()
       Throw ex
     End Try
   End Sub
@@ -298,6 +300,7 @@ Public Class ScheduleFunctions
       Next xDayHeader
       nRowPostion += 1
       frmProgressBar.ProgressBar1.PerformStep()
+      nCurrentMonth = 0
       PopulateWeek(Schedule, 0, nTotalWorkWeekDays, sFontName, sFontSize, lShowTime, frmProgressBar)
       Do While frmProgressBar.ProgressBar1.Value < frmProgressBar.ProgressBar1.Maximum
         frmProgressBar.ProgressBar1.PerformStep()
@@ -308,6 +311,7 @@ Public Class ScheduleFunctions
       oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
       oExcel.ActiveWindow.SelectedSheets.PrintPreview()
     Catch ex As Exception
+      If frmProgressBar IsNot Nothing Then frmProgressBar.Close()
       LogError.Write(ex, "PrintPreviewWorkWeek")
     End Try
   End Sub
@@ -351,6 +355,7 @@ Public Class ScheduleFunctions
       Loop Until xDayHeader > 6
       nRowPostion += 1
       frmProgressBar.ProgressBar1.PerformStep()
+      nCurrentMonth = 0
       PopulateWeek(Schedule, 0, 7, sFontName, sFontSize, lShowTime, frmProgressBar)
       Do While frmProgressBar.ProgressBar1.Value < frmProgressBar.ProgressBar1.Maximum
         frmProgressBar.ProgressBar1.PerformStep()
@@ -361,6 +366,7 @@ Public Class ScheduleFunctions
       oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
       oExcel.ActiveWindow.SelectedSheets.PrintPreview()
     Catch ex As Exception
+      If frmProgressBar IsNot Nothing Then frmProgressBar.Close()
       LogError.Write(ex, "PrintPreviewWeek")
     End Try
   End Sub
@@ -405,6 +411,7 @@ Public Class ScheduleFunctions
         xDayHeader += 1
       Loop Until xDayHeader > 6
       nRowPostion += 1
+      nCurrentMonth = 0
       ' One progress step per week. With a maximum of 10 and three steps already taken, the bar
       ' stops at full after seven weeks.
       For nCount = 0 To Schedule.Weeks - 1
@@ -420,6 +427,7 @@ Public Class ScheduleFunctions
       oExcel.WindowState = Microsoft.Office.Interop.Excel.XlWindowState.xlNormal
       oExcel.ActiveWindow.SelectedSheets.PrintPreview()
     Catch ex As Exception
+      If frmProgressBar IsNot Nothing Then frmProgressBar.Close()
       LogError.Write(ex, "PrintPreviewMonth")
     End Try
   End Sub
@@ -449,7 +457,7 @@ Public Class ScheduleFunctions
         ' Put Date of Month in Top we are up to the row with Headings
         For xDayHeader = 0 To nNumberOfDaysinWeek - 1
           oExcel.Workbooks.Application.Range(Chr(nColumnPostion + xDayHeader).ToString & nRowPostion.ToString).Select()
-          ' nCurrentMonth keeps its value across weeks and calls. The first cell whose month
+          ' nCurrentMonth keeps its value across the weeks of one export. The first cell whose month
           ' differs from the last one seen shows the month name with the day, for example "March
           ' 1". Other cells show only the day number and get the header border.
           If nCurrentMonth <> Schedule.Dates(xDayHeader + (WeekCounter * 7)).Month Then
@@ -648,9 +656,9 @@ Public Class ScheduleFunctions
               LogError.Write(ex, "PopulateWeek:SET_TimeFontBOLD")
             End Try
             Try
-              ' Starts right after the time, at the separating space. For "9:00 AM" (7 characters)
-              ' the details style begins at character 8.
-              With oExcel.Workbooks.Application.ActiveCell.Characters(Start:=sApptTime.Length + 1, Length:=csAppointmentText.Length).Font
+              ' Starts after the time and its separating space. For "9:00 AM" (7 characters)
+              ' the details style begins at character 9.
+              With oExcel.Workbooks.Application.ActiveCell.Characters(Start:=If(sApptTime.Length > 0, sApptTime.Length + 2, 1), Length:=csAppointmentText.Length).Font
                 .Name = sWordWrapFontName
                 .FontStyle = "Regular"
                 .Size = nWordWrapFontSize
@@ -682,8 +690,8 @@ Public Class ScheduleFunctions
               LogError.Write(ex, "PopulateWeek:NumberFormat_TextWrap")
             End Try
             Try
-              If Schedule.Dates(0).DayOfWeek <> System.DayOfWeek.Saturday Or Schedule.Dates(0).DayOfWeek <> System.DayOfWeek.Sunday Then
-                oExcel.Workbooks.Application.ActiveCell.Interior.ColorIndex = -1
+              If Schedule.Dates(nWeekDay + (WeekCounter * 7)).DayOfWeek <> System.DayOfWeek.Saturday And Schedule.Dates(nWeekDay + (WeekCounter * 7)).DayOfWeek <> System.DayOfWeek.Sunday Then
+                oExcel.Workbooks.Application.ActiveCell.Interior.ColorIndex = Excel.XlColorIndex.xlColorIndexNone
               End If
             Catch ex As Exception
               LogError.Write(ex, "PopulateWeek:Colorize_Weekends")
