@@ -47,11 +47,13 @@ Public Class ToolbarFunctions
                     myStream = Nothing
 
                     'bug fix - previous versions layout messed up the commandbars. added the parts to fix this.
-                    If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty Then
-                        ' The empty factory name stops the recursion after one level. The
-                        ' recursive call also sets the tag, so this call then skips its own
-                        ' styling block.
-                        ToolbarLoadLayout(FactoryLayoutName, "", UiCommandManager, inACT)
+                    If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty AndAlso File.Exists(FactoryLayoutName) Then
+                        ' The factory file is read here directly, so a failed factory load
+                        ' deletes only the saved layout file, never the factory file.
+                        myStream = New FileStream(FactoryLayoutName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                        UiCommandManager.LoadLayoutFile(myStream)
+                        myStream.Close()
+                        myStream = Nothing
                     End If
 
                     ' The tag marks a manager that has already been restyled. Once it is set,

@@ -163,9 +163,9 @@ Public Class ToolbarFunctions
             Directory.CreateDirectory(sDirectory)
         End If
         Try
-            Dim oFile As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-            UiCommandManager.SaveLayoutFile(oFile)
-            oFile.Close()
+            Using oFile As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
+                UiCommandManager.SaveLayoutFile(oFile)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "GridExSaveLayouts-" & LayoutFileName)
         End Try
@@ -186,14 +186,17 @@ Public Class ToolbarFunctions
                 oFile = Nothing
 
                 ' A layout file that loads with no commands falls back to the factory layout. The
-                ' nested call gets an empty factory name, so it recurses at most once.
-                If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty Then
-                    ToolbarLoadLayout(FactoryLayoutName, "", UiCommandManager, False)
+                ' factory file is read here directly, so only the saved layout file is ever deleted.
+                If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty AndAlso File.Exists(FactoryLayoutName) Then
+                    oFile = New FileStream(FactoryLayoutName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                    UiCommandManager.LoadLayoutFile(oFile)
+                    oFile.Close()
+                    oFile = Nothing
                 End If
 
             Catch ex As Exception
                 LogError.Write(ex, "ToolbarLoadLayout-" & LayoutFileName)
-                oFile.Close()
+                If oFile IsNot Nothing Then oFile.Close()
                 ' The unreadable layout file is deleted, so the next start does not fail on it
                 ' again.
                 File.Delete(LayoutFileName)

@@ -50,10 +50,13 @@ Public Class ToolbarFunctions
                 UiCommandManager.LoadLayoutFile(oFileStream)
                 oFileStream.Close()
                 oFileStream = Nothing
-                If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty Then
-                    ' Passing an empty factory name stops the recursion after one level. A failed
-                    ' factory load deletes the factory file through the same Catch.
-                    ToolbarLoadLayout(FactoryLayoutName, "", UiCommandManager, False)
+                If UiCommandManager.Commands.Count = 0 And FactoryLayoutName <> String.Empty AndAlso System.IO.File.Exists(FactoryLayoutName) Then
+                    ' The factory file is read here directly, so a failed factory load deletes
+                    ' only the saved layout file, never the factory file.
+                    oFileStream = New System.IO.FileStream(FactoryLayoutName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
+                    UiCommandManager.LoadLayoutFile(oFileStream)
+                    oFileStream.Close()
+                    oFileStream = Nothing
                 End If
             Catch ex As Exception
                 LogError.Write(ex, "ToolbarLoadLayout-" & LayoutFileName)
