@@ -320,11 +320,11 @@ Partial Public Class frmGridExDesigner
     End Sub
     Private Sub cboScrollBars_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         m_Grid.ScrollBars = cboScrollBars.SelectedItem
-        ' Both and Vertical let columns fit the width; Horizontal, None and Automatic switch
+        ' Vertical lets columns fit the width; Both, Horizontal, None and Automatic switch
         ' auto-resize off. The cboAutoSize text is not updated to match.
         Select Case m_Grid.ScrollBars
             Case Janus.Windows.GridEX.ScrollBars.Both
-                SetAutoSize(True)
+                SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.Horizontal
                 SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.None

@@ -510,13 +510,13 @@ Partial Public Class frmDesignerMobile
 
         Me.GridEx.ScrollBars = cboScrollBars.SelectedItem
 
-        ' Both and Automatic switch column auto-resize on. None, Vertical and Horizontal switch it
+        ' Automatic switches column auto-resize on. None, Vertical, Horizontal and Both switch it
         ' off, which also widens the visible columns by 5 pixels each time. The text of
         ' cboAutoSize is not updated here.
         Select Case Me.GridEx.ScrollBars
             Case Janus.Windows.GridEX.ScrollBars.Both
 
-                SetAutoSize(True)
+                SetAutoSize(False)
 
             Case Janus.Windows.GridEX.ScrollBars.None
 

@@ -277,18 +277,18 @@ Public Class frmAppearance
 
     Private Sub cboScrollBars_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         m_Grid.ScrollBars = CInt(cboScrollBars.SelectedItem)
-        ' The scroll bar choice also drives column auto resize: Horizontal and Both turn it on,
-        ' while None, Vertical and Automatic turn it off. The Autosize combo's text is not updated
+        ' The scroll bar choice also drives column auto resize: None and Vertical turn it on,
+        ' while Horizontal, Both and Automatic turn it off. The Autosize combo's text is not updated
         ' to match.
         Select Case m_Grid.ScrollBars
             Case Janus.Windows.GridEX.ScrollBars.Horizontal
-                SetAutoSize(True)
+                SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.None
-                SetAutoSize(False)
-            Case Janus.Windows.GridEX.ScrollBars.Vertical
-                SetAutoSize(False)
-            Case Janus.Windows.GridEX.ScrollBars.Both
                 SetAutoSize(True)
+            Case Janus.Windows.GridEX.ScrollBars.Vertical
+                SetAutoSize(True)
+            Case Janus.Windows.GridEX.ScrollBars.Both
+                SetAutoSize(False)
             Case Janus.Windows.GridEX.ScrollBars.Automatic
                 SetAutoSize(False)
         End Select
@@ -334,6 +334,7 @@ Public Class frmAppearance
             ' edits apply directly to the grid.
             formatStyles.Grid = m_Grid
             formatStyles.ShowDialog()
+            formatStyles.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
         End Try

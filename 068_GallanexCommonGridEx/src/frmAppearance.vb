@@ -283,11 +283,11 @@ Public Class frmAppearance
 
     Private Sub cboScrollBars_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         m_Grid.ScrollBars = CInt(Me.cboScrollBars.SelectedItem)
-        ' Both and None turn column auto-resize on. Horizontal, Vertical and Automatic turn it
+        ' None turns column auto-resize on. Both, Horizontal, Vertical and Automatic turn it
         ' off. The cboAutoSize text is not updated to match.
         Select Case m_Grid.ScrollBars
             Case ScrollBars.Both
-                Me.SetAutoSize(True)
+                Me.SetAutoSize(False)
             Case ScrollBars.Horizontal
                 Me.SetAutoSize(False)
             Case ScrollBars.Vertical
@@ -333,6 +333,7 @@ Public Class frmAppearance
             frmItem.Grid = m_Grid
 
             frmItem.ShowDialog()
+            frmItem.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
