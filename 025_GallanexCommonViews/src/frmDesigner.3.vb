@@ -252,6 +252,7 @@ Partial Public Class frmDesigner
                 AddHandler cboEnterKey.SelectedIndexChanged, AddressOf Me.cboEnterKey_SelectedIndexChanged
                 AddHandler cboScrollBars.SelectedIndexChanged, AddressOf Me.cboScrollBars_SelectedIndexChanged
                 AddHandler cboAutoSize.SelectedIndexChanged, AddressOf Me.cboAutoSize_SelectedIndexChanged
+                chkAllowRemoveColumns.Checked = (Me.GridEx.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.True)
                 AddHandler chkAllowRemoveColumns.CheckedChanged, AddressOf Me.chkAllowRemoveColumns_CheckedChanged
                 AddHandler UiChkRepeatParentHeaders.CheckedChanged, AddressOf Me.UiChkRepeatParentHeaders_CheckedChanged
                 AddHandler UiChkShowChildHeaders.CheckedChanged, AddressOf Me.UiChkShowChildHeaders_CheckedChanged

@@ -297,8 +297,8 @@ Public Class frmAppearancev5
                 AddHandler cboScrollBars.SelectedIndexChanged, AddressOf cboScrollBars_SelectedIndexChanged
 
                 AddHandler cboAutoSize.SelectedIndexChanged, AddressOf cboAutoSize_SelectedIndexChanged
-                ' The initial state is never read from the grid, so the box starts unchecked
-                ' whatever AllowRemoveColumns is.
+                ' The initial state is read from AllowRemoveColumns before the handler is attached.
+                chkAllowRemoveColumns.Checked = (m_Grid.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.True)
                 AddHandler chkAllowRemoveColumns.CheckedChanged, AddressOf chkAllowRemoveColumns_CheckedChanged
                 AddHandler UiChkRepeatParentHeaders.CheckedChanged, AddressOf UiChkRepeatParentHeaders_CheckedChanged
                 AddHandler UiChkShowChildHeaders.CheckedChanged, AddressOf UiChkShowChildHeaders_CheckedChanged
@@ -426,6 +426,7 @@ Public Class frmAppearancev5
             lform = New Gallanex.Common.Classes.frmFormatStylesAdvanced()
             lform.Grid = m_Grid
             lform.ShowDialog()
+            lform.Dispose()
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")

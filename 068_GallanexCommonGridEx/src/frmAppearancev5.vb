@@ -244,6 +244,7 @@ Partial Public Class frmAppearancev5
             AddHandler cboEnterKey.SelectedIndexChanged, AddressOf cboEnterKey_SelectedIndexChanged
             AddHandler cboScrollBars.SelectedIndexChanged, AddressOf cboScrollBars_SelectedIndexChanged
             AddHandler cboAutoSize.SelectedIndexChanged, AddressOf cboAutoSize_SelectedIndexChanged
+            chkAllowRemoveColumns.Checked = (m_Grid.AllowRemoveColumns = Janus.Windows.GridEX.InheritableBoolean.True)
             AddHandler chkAllowRemoveColumns.CheckedChanged, AddressOf chkAllowRemoveColumns_CheckedChanged
             AddHandler UiChkRepeatParentHeaders.CheckedChanged, AddressOf UiChkRepeatParentHeaders_CheckedChanged
             AddHandler UiChkShowChildHeaders.CheckedChanged, AddressOf UiChkShowChildHeaders_CheckedChanged
@@ -354,6 +355,7 @@ Partial Public Class frmAppearancev5
             frmAdvanced.Grid = m_Grid
 
             frmAdvanced.ShowDialog()
+            frmAdvanced.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "frmFormatStyles:uiBtnAdvanced_Click")
         End Try
