@@ -69,9 +69,9 @@ Public Class frmGroupBy
         Dim count As Integer
 
         ' Index 0 is "(None)" and -1 means no selection, so only indexes above 0 count. The
-        ' cascade handlers keep a later slot at "(None)" while an earlier one is empty, so the
-        ' highest chosen slot gives the count. Example: slots 0 and 1 chosen, slots 2 and 3
-        ' "(None)", so count = 2.
+        ' highest chosen slot gives the most groups there can be: a group on a hidden column
+        ' leaves its slot with no selection, so the array is trimmed to the slots filled below.
+        ' Example: slots 0 and 1 chosen, slots 2 and 3 "(None)", so count = 2.
         If cboColumn3.SelectedIndex > 0 Then
             count = 4
         ElseIf cboColumn2.SelectedIndex > 0 Then
@@ -88,20 +88,26 @@ Public Class frmGroupBy
         ' Clear All hands back.
         ReDim groups(count - 1)
 
-        If count > 0 Then
-            ' Slots fill in order, so slot 0 is always set when count is above 0. Index 0 is the
+        Dim filled As Integer = 0
+        If cboColumn0.SelectedIndex > 0 Then
+            ' Only slots with a column chosen are added, packed in order. Index 0 is the
             ' "(None)" item, so its Value is never cast here.
-            groups(0) = CreateGroup(CType(CType(cboColumn0.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending0.Checked)
+            groups(filled) = CreateGroup(CType(CType(cboColumn0.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending0.Checked)
+            filled += 1
         End If
-        If count > 1 Then
-            groups(1) = CreateGroup(CType(CType(cboColumn1.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending1.Checked)
+        If cboColumn1.SelectedIndex > 0 Then
+            groups(filled) = CreateGroup(CType(CType(cboColumn1.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending1.Checked)
+            filled += 1
         End If
-        If count > 2 Then
-            groups(2) = CreateGroup(CType(CType(cboColumn2.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending2.Checked)
+        If cboColumn2.SelectedIndex > 0 Then
+            groups(filled) = CreateGroup(CType(CType(cboColumn2.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending2.Checked)
+            filled += 1
         End If
-        If count > 3 Then
-            groups(3) = CreateGroup(CType(CType(cboColumn3.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending3.Checked)
+        If cboColumn3.SelectedIndex > 0 Then
+            groups(filled) = CreateGroup(CType(CType(cboColumn3.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value, Janus.Windows.GridEX.GridEXColumn), optAscending3.Checked)
+            filled += 1
         End If
+        ReDim Preserve groups(filled - 1)
 
         Return groups
     End Function

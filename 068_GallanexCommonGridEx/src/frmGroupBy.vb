@@ -82,8 +82,8 @@ Public Class frmGroupBy
     Private Function CreateGroups() As Janus.Windows.GridEX.GridEXGroup()
         ' Work out how many groups we will have
         Dim groupCount As Integer
-        ' The highest non-(None) slot sets the count. The cascade handlers force every slot after
-        ' a (None) to (None), so the chosen slots always run from 0 with no gaps.
+        ' The highest non-(None) slot sets the most groups there can be. A group on a hidden column
+        ' leaves its slot with no selection, so the chosen slots may have gaps.
         If cboColumn3.SelectedIndex > 0 Then
             groupCount = 4
         ElseIf cboColumn2.SelectedIndex > 0 Then
@@ -99,14 +99,28 @@ Public Class frmGroupBy
         ' Create the array of groups
         Dim groups(groupCount - 1) As Janus.Windows.GridEX.GridEXGroup
 
-        ' Fill in the groups array.
-        If groupCount > 0 Then groups(0) = Me.CreateGroup(DirectCast(cboColumn0.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending0.Checked)
-        If groupCount > 1 Then groups(1) = Me.CreateGroup(DirectCast(cboColumn1.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending1.Checked)
-        If groupCount > 2 Then groups(2) = Me.CreateGroup(DirectCast(cboColumn2.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending2.Checked)
-        If groupCount > 3 Then groups(3) = Me.CreateGroup(DirectCast(cboColumn3.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending3.Checked)
+        ' Fill in the groups array, only from the slots with a column chosen, packed in order.
+        Dim filled As Integer = 0
+        If cboColumn0.SelectedIndex > 0 Then
+            groups(filled) = Me.CreateGroup(DirectCast(cboColumn0.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending0.Checked)
+            filled += 1
+        End If
+        If cboColumn1.SelectedIndex > 0 Then
+            groups(filled) = Me.CreateGroup(DirectCast(cboColumn1.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending1.Checked)
+            filled += 1
+        End If
+        If cboColumn2.SelectedIndex > 0 Then
+            groups(filled) = Me.CreateGroup(DirectCast(cboColumn2.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending2.Checked)
+            filled += 1
+        End If
+        If cboColumn3.SelectedIndex > 0 Then
+            groups(filled) = Me.CreateGroup(DirectCast(cboColumn3.SelectedItem, Classes.Objects.ObjectNamed).Value, Me.optAscending3.Checked)
+            filled += 1
+        End If
+        ReDim Preserve groups(filled - 1)
 
-        ' When groupCount is 0 the array is declared with upper bound -1, so an empty array is
-        ' returned, not Nothing.
+        ' When no slot is chosen the array has upper bound -1, so an empty array is returned, not
+        ' Nothing.
         Return groups
     End Function
 
