@@ -88,7 +88,7 @@ Partial Public Class frmPrintPreview
                 ' Pushes the grid below the header image. For example, an image 120 high with
                 ' DefaultMarginTop 0 gives a top margin of 120. This overrides any top margin set
                 ' earlier.
-                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = Value.Height + DefaultMarginTop
+                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = _HeaderImage.Height + DefaultMarginTop
             End If
         End Set
     End Property
@@ -456,6 +456,7 @@ Partial Public Class frmPrintPreview
                 ' Fills the area gray first, so transparent parts of the image print gray.
                 e.Graphics.FillRectangle(Brushes.Gray, destRect)
                 e.Graphics.DrawImage(Me.HeaderImage, destRect, 0, 0, Me.HeaderImage.Width, Me.HeaderImage.Height, GraphicsUnit.Pixel, pageImageAttributes)
+                pageImageAttributes.Dispose()
             End If
         End If
 

@@ -48,7 +48,7 @@ Partial Public Class frmPrintPreview
                 ' do not rescale an already scaled image.
                 _HeaderImage = Images.CreateThumbNail(_HeaderImageOriginal, defaultImageWidth)
                 'overright top margin based on image width
-                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = value.Height + DefaultMarginTop
+                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = _HeaderImage.Height + DefaultMarginTop
             End If
         End Set
     End Property
@@ -422,6 +422,7 @@ Partial Public Class frmPrintPreview
             Dim rect1 As RectangleF = dxrect2
             e.Graphics.FillRectangle(Brushes.Gray, dxrect)
             e.Graphics.DrawImage(Me.HeaderImage, dxrect, 0, 0, HeaderImage.Width, HeaderImage.Height, GraphicsUnit.Pixel, wm)
+            wm.Dispose()
         End If
     End Sub
 

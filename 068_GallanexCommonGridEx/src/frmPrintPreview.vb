@@ -513,6 +513,7 @@ Public Class frmPrintPreview
             ' case rather than clamping the solid color. To avoid this, can use
             ' wrapmode.tileflipXY. 
             e.Graphics.DrawImage(HeaderImage, targetrect, 0, 0, HeaderImage.Width, HeaderImage.Height, GraphicsUnit.Pixel, ia)
+            ia.Dispose()
         End If
 
     End Sub
@@ -795,9 +796,9 @@ Public Class frmPrintPreview
                 ' The thumbnail is always made from the stored full-size image, so repeated
                 ' resizing does not lose quality.
                 _HeaderImage = Gallanex.Common.Utilities.Images.CreateThumbNail(_HeaderImageOriginal, PageWidthSize)
-                ' Pushes the grid below the header by setting the top margin to the passed image's
+                ' Pushes the grid below the header by setting the top margin to the drawn image's
                 ' height plus DefaultMarginTop.
-                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = Value.Height + DefaultMarginTop
+                PrintPreviewControl1.Document.DefaultPageSettings.Margins.Top = _HeaderImage.Height + DefaultMarginTop
 
             End If
 
