@@ -131,11 +131,12 @@ Public Class frmPrintPreviewTimeline
     End Sub
 
     ''' <summary>
-    ''' The same document is assigned again to rebuild the preview after the name is edited.
+    ''' The edited name is written to the document, which is then assigned again to rebuild the preview.
     ''' </summary>
     Private Sub cmdDocumentName_ControlValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
         Dim doc As System.Drawing.Printing.PrintDocument
         doc = PrintPreviewControl1.Document
+        doc.DocumentName = Convert.ToString(Me.cmdDocumentName.ControlValue)
         PrintPreviewControl1.Document = doc
     End Sub
 
@@ -171,8 +172,9 @@ Public Class frmPrintPreviewTimeline
             Case rbnPageSetup.Key
                 Try
                     Cursor = Windows.Forms.Cursors.WaitCursor
-                    Dim frm As New frmPageSetup()
-                    frm.ShowDialog()
+                    Using frm As New frmPageSetup()
+                        frm.ShowDialog()
+                    End Using
                     ' The preview is redrawn once the setup dialog closes so that changed settings
                     ' show.
                     PrintPreviewControl1.InvalidatePreview()
@@ -252,11 +254,15 @@ Public Class frmPrintPreviewTimeline
             ' Previous and Next use Timeline, which only the three-argument Show sets. After the
             ' timeline moves, the preview is redrawn to show its new position.
             Case rbPreviousPage.Key
-                Timeline.MovePrevious()
-                PrintPreviewControl1.InvalidatePreview()
+                If Timeline IsNot Nothing Then
+                    Timeline.MovePrevious()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
             Case rbnNextPage.Key
-                Timeline.MoveNext()
-                PrintPreviewControl1.InvalidatePreview()
+                If Timeline IsNot Nothing Then
+                    Timeline.MoveNext()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
             Case rbnZoom.Key
                 Zoom()
             Case "cmdZoom100"

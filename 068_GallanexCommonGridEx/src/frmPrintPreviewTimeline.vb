@@ -154,9 +154,10 @@ Public Class frmPrintPreviewTimeline
     Private Sub cmdDocumentName_ControlValueChanged _
       (ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
 
-        ' Reassigning the current document is used to refresh the preview. The typed name is not
-        ' copied into the document here.
+        ' The typed name is copied into the document, and reassigning the current document
+        ' refreshes the preview.
         Dim doc As Printing.PrintDocument = PrintPreviewControl1.Document
+        doc.DocumentName = Convert.ToString(cmdDocumentName.ControlValue)
         PrintPreviewControl1.Document = doc
 
 
@@ -205,6 +206,7 @@ Public Class frmPrintPreviewTimeline
                     ' The dialog is modal. The preview is invalidated after it closes so any
                     ' changed page settings are redrawn.
                     pageSetup.ShowDialog()
+                    pageSetup.Dispose()
                     Me.PrintPreviewControl1.InvalidatePreview()
 
                     Cursor = Cursors.Default
@@ -275,11 +277,15 @@ Public Class frmPrintPreviewTimeline
             Case Me.rbPreviousPage.Key
                 ' Timeline is set only by the three-argument Show. After the two-argument Show it
                 ' is Nothing.
-                Timeline.MovePrevious()
-                PrintPreviewControl1.InvalidatePreview()
+                If Timeline IsNot Nothing Then
+                    Timeline.MovePrevious()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
             Case Me.rbnNextPage.Key
-                Timeline.MoveNext()
-                PrintPreviewControl1.InvalidatePreview()
+                If Timeline IsNot Nothing Then
+                    Timeline.MoveNext()
+                    PrintPreviewControl1.InvalidatePreview()
+                End If
             Case Me.rbnZoom.Key
                 Zoom()
             Case "cmdZoom100"
