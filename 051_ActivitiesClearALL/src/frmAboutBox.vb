@@ -107,6 +107,7 @@ Public NotInheritable Class frmAboutBox
                 frm.Show()
                 frm.Refresh()
                 Dim CancelNow As Boolean = False
+                Dim Failed As Integer = 0
 
                 For Each A As Activity In DA
                     ' Answering No resets the flag and carries on with the current activity.
@@ -118,12 +119,13 @@ Public NotInheritable Class frmAboutBox
 
                         frm.EscapeKeyPressed = False
                     End If
-                    ' An activity that fails to update is skipped silently but still advances the
-                    ' counter and the bar.
+                    ' An activity that fails to update is skipped and counted as failed, but still
+                    ' advances the counter and the bar.
                     Try
                         A.IsCleared = True
                         A.Update()
                     Catch ex As Exception
+                        Failed += 1
                     End Try
 
                     ' Count is raised after this line, so the first activity shows as "0 of N".
@@ -137,9 +139,8 @@ Public NotInheritable Class frmAboutBox
                 frm.Hide()
                 frm.Dispose()
                 If CancelNow = False Then
-                    ' Reports the size of the fetched list, which includes activities whose update
-                    ' threw.
-                    MessageBox.Show(DA.Count.ToString("N0") & " marked as cleared.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    ' Reports how many activities were updated and how many failed.
+                    MessageBox.Show((DA.Count - Failed).ToString("N0") & " marked as cleared, " & Failed.ToString("N0") & " failed.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
 
                 HostFramework.Activities.ResumeNotification()
@@ -190,6 +191,7 @@ Public NotInheritable Class frmAboutBox
                 frm.Show()
                 frm.Refresh()
                 Dim CancelNow As Boolean = False
+                Dim Failed As Integer = 0
 
 
                 For Each A As Activity In DA
@@ -229,10 +231,11 @@ Public NotInheritable Class frmAboutBox
                             End Try
                         End If
 
-                        ' A failed delete is ignored and the loop moves on.
+                        ' A failed delete is counted and the loop moves on.
                         Try
                             HostFramework.Activities.DeleteActivity(A, AccessorInfo, True)
                         Catch ex As Exception
+                            Failed += 1
                         End Try
 
 
@@ -243,6 +246,7 @@ Public NotInheritable Class frmAboutBox
                         frm.ProgressBar1.PerformStep()
                         Application.DoEvents()
                     Catch ex As Exception
+                        Failed += 1
                         Dim str As String = "RR"
                     End Try
                 Next
@@ -251,7 +255,7 @@ Public NotInheritable Class frmAboutBox
                 ' Set on both a finished and a stopped run.
                 Me.lblStatusDelete.Text = "Completed"
                 If CancelNow = False Then
-                    MessageBox.Show(DA.Count.ToString("N0") & " deleted.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show((DA.Count - Failed).ToString("N0") & " deleted, " & Failed.ToString("N0") & " failed.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
 
                 HostFramework.Activities.ResumeNotification()
