@@ -42,7 +42,7 @@ Partial Public Class ComponentsBaseGallanex
     Private _ShowToolbar As Boolean = True
     Private _ShowHeader As Boolean = True
 
-    Private _HostControl As IHostControlBoundComponent
+    Private _HostControl As System.Windows.Forms.Control
     Private usrComponentGenericDesignMode As ComponentListPlaceHolder
     Dim usrComponentControlGeneric As usrComponentControlGeneric
 
@@ -152,7 +152,8 @@ Partial Public Class ComponentsBaseGallanex
 
             ' This runs in both design and run mode, so every Style change is written to the
             ' per-layout preferences as the enum name.
-            PreferencesComponent.SetValue("Entity.ComponentMode", _EntityComponentMode.ToString)
+            Dim prefs As Preferences_Component = PreferencesComponent
+            If Not prefs Is Nothing Then prefs.SetValue("Entity.ComponentMode", _EntityComponentMode.ToString)
         End Set
     End Property
 #End Region
@@ -187,6 +188,7 @@ Partial Public Class ComponentsBaseGallanex
     ''' </summary>
     Private Sub RemoveComponent()
         Try
+            RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
             If Not usrComponentControlGeneric Is Nothing Then
 
                 usrComponentControlGeneric.RemoveAllHandlers()
@@ -418,14 +420,15 @@ Partial Public Class ComponentsBaseGallanex
                     Else
                         ' The dialog opens with the current TableName, which is always empty
                         ' at this point.
-                        Dim dlgResults As New frmSelectCustomTable(HostApplication, HostFramework, TableName, True, GallanexEnumorators.ComponentStyle.jgx1)
-                        If dlgResults.ShowDialog() = DialogResult.OK Then
-                            TableName = dlgResults.GetTableName
-                        Else
-                            ' Gray marks a control whose table selection was cancelled.
-                            BackColor = System.Drawing.Color.Gray
-                            Return False
-                        End If
+                        Using dlgResults As New frmSelectCustomTable(HostApplication, HostFramework, TableName, True, GallanexEnumorators.ComponentStyle.jgx1)
+                            If dlgResults.ShowDialog() = DialogResult.OK Then
+                                TableName = dlgResults.GetTableName
+                            Else
+                                ' Gray marks a control whose table selection was cancelled.
+                                BackColor = System.Drawing.Color.Gray
+                                Return False
+                            End If
+                        End Using
                     End If
                 End If
             End If
@@ -485,8 +488,11 @@ Partial Public Class ComponentsBaseGallanex
             ' place. With the field cleared, the next AddComponent builds a fresh control.
             If layoutFileInfo.layoutType = Act.UI.LayoutDesigner.LayoutType.Screen Then
                 If Not usrComponentControlGeneric Is Nothing Then
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
                 End If
             End If

@@ -38,7 +38,7 @@ Partial Public Class ComponentsBaseGallanex
     Private _ShowHeader As Boolean = True
     Private _ShowModePanel As Boolean = False
     Private _ShowAllRecords As Boolean = False
-    Private _HostControl As IHostControlBoundComponent
+    Private _HostControl As Control
 
 
 #End Region
@@ -589,7 +589,7 @@ Partial Public Class ComponentsBaseGallanex
     Friend Function LoadPreferences() As Boolean
         Try
 
-            Dim dialog As New wzdListComponent(HostFramework, Me)
+            Using dialog As New wzdListComponent(HostFramework, Me)
 
             If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Me.ComponentStyle = dialog.ComponentStyle
@@ -634,6 +634,7 @@ Partial Public Class ComponentsBaseGallanex
                 LoadPreferences = False
                 Exit Function
             End If
+            End Using
 
             Return True
 
@@ -699,24 +700,32 @@ Partial Public Class ComponentsBaseGallanex
 
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case LayoutType.ContactDetailView And ActWindowName = "Contact Detail"
 
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case LayoutType.GroupDetailView And ActWindowName = "Group Detail"
 
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case LayoutType.OpportunityDetailView And ActWindowName = "OpportunityDetailView"
 
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case Else
