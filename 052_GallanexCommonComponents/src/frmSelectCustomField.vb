@@ -77,17 +77,16 @@ Public Class frmSelectCustomField
         Dim DefineFieldsDialog As Act.UI.Database.DefineFieldsDialog
         Dim RecordType As Act.Framework.RecordType
 
-        ' The record type comes from the current view, not from cboTableType, so the new-field
-        ' screen may open for a different type than the one selected. Unknown views fall back to
-        ' Contact.
-        Select Case HostApplication.CurrentViewName
-            Case "Act.UI.IContactListView", "Act.UI.IContactDetailView"
+        ' The record type comes from the type selected in cboTableType, using the item order set
+        ' in the constructor. No selection falls back to Contact.
+        Select Case cboTableType.SelectedIndex
+            Case 0
                 RecordType = Act.Framework.RecordType.Contact
-            Case "Act.UI.ICompanyListView", "Act.UI.ICompanyDetailView"
+            Case 1
                 RecordType = Act.Framework.RecordType.Company
-            Case "Act.UI.IGroupListView", "Act.UI.IGroupDetailView"
+            Case 2
                 RecordType = Act.Framework.RecordType.Group
-            Case "Act.UI.IOpportunityView", "Act.UI.IOpportunityDetailView"
+            Case 3
                 RecordType = Act.Framework.RecordType.Opportunity
             Case Else
                 RecordType = Act.Framework.RecordType.Contact
@@ -100,6 +99,7 @@ Public Class frmSelectCustomField
 
         DefineFieldsDialog = New Act.UI.Database.DefineFieldsDialog(HostFramework, Act.UI.Database.DefineFieldsDialogMode.View, RecordType)
         DefineFieldsDialog.ShowDialog()
+        DefineFieldsDialog.Dispose()
 
         ' Any exception from unlocking, resuming or refreshing is swallowed, so the field list is
         ' still rebuilt; a throw at one step skips the steps after it.
