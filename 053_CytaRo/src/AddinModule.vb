@@ -161,7 +161,8 @@ Public Class AddinModule
                     ' rather than on the next refresh.
                     doc.Fields.Add(doc.Application.Selection.Range, wdFieldDocVariable, fd, emptyObject).Update()
                 Catch ex As Exception
-                    ' An insertion failure ends the call without logging.
+                    ' An insertion failure is logged and ends the call.
+                    LogError.Write(ex, "addField")
                     Return
                 End Try
             End If
@@ -263,7 +264,7 @@ Public Class AddinModule
     Private Sub AdxCmdAttachtoOpportunity_Click(ByVal sender As Object) Handles AdxCmdAttachtoOpportunity.Click
         Try
             ' The attach dialog opens only after a successful logon. Otherwise nothing is shown.
-            If ACTramework Is Nothing Then UpdateACTFrameWork()
+            UpdateACTFrameWork()
             If ACTramework.IsLoggedOn Then
                 ' GetEmailItem may return Nothing when no mail is open or selected.
                 Dim frm As New frmAttachToOpportunity(ACTramework, GetEmailItem)
@@ -308,15 +309,18 @@ Public Class AddinModule
                     Runtime.InteropServices.Marshal.ReleaseComObject(_explorer)
                     Return oItem
                 End If
+                Runtime.InteropServices.Marshal.ReleaseComObject(_selection)
+                Runtime.InteropServices.Marshal.ReleaseComObject(_explorer)
 
             End If
             Return oItem
         Catch ex As Exception
             LogError.Write(ex, "GetEmailItem")
+        Finally
+            If Not oInsp Is Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(oInsp) Then
+                Runtime.InteropServices.Marshal.ReleaseComObject(oInsp)
+            End If
         End Try
-        If Not oInsp Is Nothing Then
-            Runtime.InteropServices.Marshal.ReleaseComObject(oInsp)
-        End If
         Return Nothing
     End Function
 
