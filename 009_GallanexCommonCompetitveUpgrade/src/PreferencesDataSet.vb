@@ -115,21 +115,27 @@ Public Class PreferencesDataSet
     End Function
 
     Public Sub SetValue(ByVal AttributeName As String, ByVal Value As String)
+        Dim rowUpdated As Boolean = False
         Try
 
             Dim oDR As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
 
             If oDR Is Nothing Then
                 oDR = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oDR("PreferenceName") = AttributeName
+                oDR("PreferenceName") = AttributeName.Trim
                 oDR("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oDR)
             Else
                 oDR("PreferenceValue") = Value
             End If
+            rowUpdated = True
             ' Every change rewrites the whole file.
             oDataSetConfig.WriteXml(AppConfigFilename)
         Catch ex As Exception
+            If Not rowUpdated Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return
+            End If
             ' A failed save is retried once after 5 seconds; a second failure is only logged, and
             ' the change stays in memory.
             System.Threading.Thread.Sleep(5000)

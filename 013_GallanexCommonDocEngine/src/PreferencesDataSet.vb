@@ -224,21 +224,27 @@ Public Class PreferencesDataSet
   End Function
 
   Sub SetValue(ByVal AttributeName As String, ByVal Value As String)
+    Dim rowUpdated As Boolean = False
     Try
       'If the key cannot be found, create a new one
       Dim keyValue = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
       If keyValue Is Nothing Then
         Dim drNew = oDataSetConfig.Tables(ConfigTableName).NewRow()
-        drNew("PreferenceName") = AttributeName
+        drNew("PreferenceName") = AttributeName.Trim
         drNew("PreferenceValue") = Value
         oDataSetConfig.Tables(0).Rows.Add(drNew)
       Else
         keyValue("PreferenceValue") = Value
       End If
+      rowUpdated = True
       ' Every change rewrites the whole file. This write has no schema, so on the next load the
       ' columns are read back as text.
       oDataSetConfig.WriteXml(AppConfigFilename)
     Catch ex As Exception
+      If Not rowUpdated Then
+        LogError.Write(ex, "PreferencesDataSet:SetValue")
+        Return
+      End If
       ' The write is retried once after one second; a second failure is only logged.
       Threading.Thread.Sleep(1000)
       Try

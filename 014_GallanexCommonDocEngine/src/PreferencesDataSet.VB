@@ -231,18 +231,24 @@ Public Class PreferencesDataSet
     End Function
 
     Public Sub SetValue(ByVal AttributeName As String, ByVal Value As String)
+        Dim rowUpdated As Boolean = False
         Try
             Dim drAtt As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If drAtt Is Nothing Then
                 Dim drNewRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                drNewRow("PreferenceName") = AttributeName
+                drNewRow("PreferenceName") = AttributeName.Trim
                 drNewRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(drNewRow)
             Else
                 drAtt("PreferenceValue") = Value
             End If
+            rowUpdated = True
             oDataSetConfig.WriteXml(AppConfigFilename)
         Catch ex As Exception
+            If Not rowUpdated Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return
+            End If
             System.Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

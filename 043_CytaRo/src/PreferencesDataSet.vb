@@ -150,18 +150,24 @@ Public Class PreferencesDataSet
     End Function
 
     Public Sub SetValue(ByVal AttributeName As String, ByVal Value As String)
+        Dim rowUpdated As Boolean = False
         Try
             Dim dr As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If dr Is Nothing Then
                 Dim newDR As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                newDR("PreferenceName") = AttributeName
+                newDR("PreferenceName") = AttributeName.Trim
                 newDR("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(newDR)
             Else
                 dr("PreferenceValue") = Value
             End If
+            rowUpdated = True
             oDataSetConfig.WriteXml(AppConfigFilename)
         Catch ex As Exception
+            If Not rowUpdated Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return
+            End If
             Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

@@ -135,21 +135,27 @@ Public Class PreferencesDataSet
     Public Sub SetValue(ByVal AttributeName As String, ByVal Value As String)
         ' save a value of a attribute  in a datase and in the config xml file
         ' do not write new files
+        Dim rowUpdated As Boolean = False
         Try
             Dim rPreferences As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim())
             If rPreferences Is Nothing Then
                 rPreferences = oDataSetConfig.Tables(ConfigTableName).NewRow
-                rPreferences("PreferenceName") = AttributeName
+                rPreferences("PreferenceName") = AttributeName.Trim()
                 rPreferences("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(rPreferences)
             Else
                 rPreferences("PreferenceValue") = Value
             End If
+            rowUpdated = True
 
             ' Every change rewrites the whole file.
             oDataSetConfig.WriteXml(Me.AppConfigFilename)
 
         Catch ex As Exception
+            If Not rowUpdated Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return
+            End If
             ' The write is retried once after a five-second wait, which blocks the caller. If the
             ' retry also fails, the change stays in memory only.
             Threading.Thread.Sleep(5000)
