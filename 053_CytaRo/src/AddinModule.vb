@@ -345,7 +345,8 @@ Public Class AddinModule
     Private Function LoginToACTDatabase(ByVal LastPadFile As String) As Boolean
 
         Try
-            ' Each call makes a new framework instance, replacing any earlier session object.
+            ' Each call logs off any earlier session and makes a new framework instance.
+            If ACTramework IsNot Nothing AndAlso ACTramework.IsLoggedOn Then ACTramework.LogOff()
             ACTramework = New Act.Framework.ActFramework()
 
             Dim LastUser As String = PreferencesOutlookPlugin.GetValue("Lastusr")
@@ -421,9 +422,9 @@ Public Class AddinModule
                             ACTramework.LogOn(LastPadFile, LogInForm.UsernameTextBox.Text.Trim, LogInForm.PasswordTextBox.Text.Trim)
 
                             ' These are reached only when LogOn did not throw. The logon uses
-                            ' trimmed text, while the raw text is what gets stored.
-                            PreferencesOutlookPlugin.SetValue("Lastusr", Pw.Encrypt(LogInForm.UsernameTextBox.Text))
-                            PreferencesOutlookPlugin.SetValue("Lastpw", Pw.Encrypt(LogInForm.PasswordTextBox.Text))
+                            ' trimmed text, which is what gets stored.
+                            PreferencesOutlookPlugin.SetValue("Lastusr", Pw.Encrypt(LogInForm.UsernameTextBox.Text.Trim))
+                            PreferencesOutlookPlugin.SetValue("Lastpw", Pw.Encrypt(LogInForm.PasswordTextBox.Text.Trim))
 
                         Catch ex As Exception
                             MessageBox.Show("Could not log into that database. Reason: " & ex.Message & vbCr & vbCr & "Please make sure it has been updated by opening it in ACT!", "ACT!", MessageBoxButtons.OK, MessageBoxIcon.Information)

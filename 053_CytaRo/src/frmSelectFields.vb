@@ -146,6 +146,7 @@ Public Class frmSelectFields
     ''' </summary>
     Private Function LoginToACTDatabase(ByVal LastPadFile As String) As Boolean
 
+        If ACTFM IsNot Nothing AndAlso ACTFM.IsLoggedOn Then ACTFM.LogOff()
         ACTFM = New Act.Framework.ActFramework
         Dim LastUser As String = Preferences.GetValue("Lastusr")
         Dim LastPass As String = Preferences.GetValue("Lastpw")
@@ -216,8 +217,8 @@ Public Class frmSelectFields
                         ACTFM.LogOn(LastPadFile, Login.UsernameTextBox.Text.Trim, Login.PasswordTextBox.Text.Trim)
                         ' Reached only when LogOn did not throw, so failed credentials are never
                         ' stored.
-                        Preferences.SetValue("Lastusr", Pw.Encrypt(Login.UsernameTextBox.Text))
-                        Preferences.SetValue("Lastpw", Pw.Encrypt(Login.PasswordTextBox.Text))
+                        Preferences.SetValue("Lastusr", Pw.Encrypt(Login.UsernameTextBox.Text.Trim))
+                        Preferences.SetValue("Lastpw", Pw.Encrypt(Login.PasswordTextBox.Text.Trim))
                         Me.txtdbName.Text = LastPadFile.Substring(LastPadFile.LastIndexOf("\") + 1)
                     Catch ex As Exception
                         MessageBox.Show("Could not log into that database. Reason: " & ex.Message & vbCr & vbCr & "Please make sure it has been updated by opening it in ACT!", "ACT!", MessageBoxButtons.OK, MessageBoxIcon.Information)

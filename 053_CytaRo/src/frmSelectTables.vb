@@ -184,11 +184,11 @@ Public Class frmSelectTables
             If ACTFM.IsLoggedOn Then
               ACTFM.LogOff()
             End If
-            ' Credentials are trimmed for the logon but stored untrimmed. They are saved only when
+            ' Credentials are trimmed for the logon and stored trimmed. They are saved only when
             ' LogOn does not throw.
             ACTFM.LogOn(LastPadFile, aLogin.UsernameTextBox.Text.Trim(), aLogin.PasswordTextBox.Text.Trim())
-            Preferences.SetValue("Lastusr", Pw.Encrypt(aLogin.UsernameTextBox.Text))
-            Preferences.SetValue("Lastpw", Pw.Encrypt(aLogin.PasswordTextBox.Text))
+            Preferences.SetValue("Lastusr", Pw.Encrypt(aLogin.UsernameTextBox.Text.Trim()))
+            Preferences.SetValue("Lastpw", Pw.Encrypt(aLogin.PasswordTextBox.Text.Trim()))
             txtdbName.Text = LastPadFile.Substring(LastPadFile.LastIndexOf("\") + 1)
           Catch objException As System.Exception
             MessageBox.Show("Could not log into that database. Reason: " & objException.Message & _
