@@ -114,6 +114,9 @@ Public Class frmSelectTables
   Private Function LoginToACTDatabase(ByVal LastPadFile As String) As Boolean
     ' Each call starts from a new framework instance, so the IsLoggedOn checks below reflect only
     ' this attempt and not any earlier session.
+    If ACTFM IsNot Nothing AndAlso ACTFM.IsLoggedOn Then
+      ACTFM.LogOff()
+    End If
     ACTFM = New Act.Framework.ActFramework()
 
     Dim sUsername As String = Preferences.GetValue("Lastusr")
