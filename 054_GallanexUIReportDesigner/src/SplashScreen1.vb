@@ -99,7 +99,7 @@ Public NotInheritable Class SplashScreen1
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
 
-        System.Diagnostics.Process.Start("Http:///www.vendor.example")
+        System.Diagnostics.Process.Start("Http://www.vendor.example")
 
     End Sub
 
