@@ -273,12 +273,12 @@ Public Class usrViewReports
 
             Try
                 ' Setting Row throws when the old index no longer exists, for example after
-                ' reports were removed. It then falls back to row 1, but only if any rows are
-                ' left.
+                ' reports were removed. It then falls back to the first row, but only if any rows
+                ' are left.
                 GridExReports.Row = previousGridRow
             Catch ex As Exception
                 If GridExReports.RowCount > 0 Then
-                    GridExReports.Row = 1
+                    GridExReports.Row = 0
                 End If
 
             End Try

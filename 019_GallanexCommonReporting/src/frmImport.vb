@@ -200,7 +200,7 @@ Public Class frmImport
                 Try
                     Me.GridExReports.Row = tempRow
                 Catch ex As Exception
-                    If Me.GridExReports.RowCount > 0 Then Me.GridExReports.Row = 1
+                    If Me.GridExReports.RowCount > 0 Then Me.GridExReports.Row = 0
                 End Try
 
             Catch ex As Exception

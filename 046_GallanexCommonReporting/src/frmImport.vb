@@ -185,7 +185,7 @@ Public Class frmImport
                     Me.GridExReports.Row = CurrentRow
                 Catch ex As Exception
                     If GridExReports.RowCount > 0 Then
-                        GridExReports.Row = 1
+                        GridExReports.Row = 0
                     End If
                 End Try
                 oProgress.Close()

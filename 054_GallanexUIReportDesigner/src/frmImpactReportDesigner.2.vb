@@ -384,6 +384,7 @@ Partial Public Class frmImpactReportDesigner
             LogError.Write(ex, "GropuByColumns")
         End Try
 
+        Dim formProgressBar As frmProgressBar = Nothing
         Try
 
             Dim RowLocationReport As Integer = GridExReports.Row
@@ -431,7 +432,7 @@ Partial Public Class frmImpactReportDesigner
             Dim FilesdirInfo As FileInfo() = dirInfo.GetFiles("*.repx")
 
             Dim i As Integer
-            Dim formProgressBar As New frmProgressBar
+            formProgressBar = New frmProgressBar
             formProgressBar.Text = "Refreshing reports."
             If AskToLoadReports Then
                 ' The progress bar steps once per .repx file. It is shown only when every file has
@@ -458,7 +459,7 @@ Partial Public Class frmImpactReportDesigner
                     ' rebuild.
                     Try
 
-                        Dim CustomReport As New XtraReportACT
+                        Using CustomReport As New XtraReportACT
                         CustomReport.LoadLayout(reportFile.FullName)
                         CustomReport.ReportPath = reportFile.FullName
                         CustomReport.CurrentDatabase = CurrentDatabase
@@ -475,6 +476,7 @@ Partial Public Class frmImpactReportDesigner
                         dr("Security") = CustomReport.SecurityRole.ToString
                         dr("Location") = reportFile.FullName
                         dt.Rows.Add(dr)
+                        End Using
                     Catch ex As Exception
                         LogError.Write(ex, "Error reading report: " & reportFile.FullName)
                     End Try
@@ -504,12 +506,12 @@ Partial Public Class frmImpactReportDesigner
 
             GridExReports.SetDataBinding(dt, "")
 
-            ' Setting a row index that no longer exists throws; the fallback selects row 1 when
-            ' any rows exist.
+            ' Setting a row index that no longer exists throws; the fallback selects the first row
+            ' when any rows exist.
             Try
                 GridExReports.Row = RowLocationReport
             Catch ex As Exception
-                If GridExReports.RowCount > 0 Then GridExReports.Row = 1
+                If GridExReports.RowCount > 0 Then GridExReports.Row = 0
             End Try
 
             ' The first load after logon applies stored expand flags, keyed as
@@ -558,6 +560,10 @@ Partial Public Class frmImpactReportDesigner
 
         Catch ex As Exception
             LogError.Write(ex, "RefreshReportsGrid")
+            If formProgressBar IsNot Nothing Then
+                formProgressBar.Close()
+                formProgressBar.Dispose()
+            End If
         End Try
     End Sub
 
