@@ -119,7 +119,7 @@ Partial Public Class frmImpactReportDesigner
                 Using Con As New OleDb.OleDbConnection(CurrentConnectionString)
                     Dim myUserDataTable As New DataTable
                     Dim da As New OleDb.OleDbDataAdapter("SELECT CONTACTID, LOGIN, NAME, ROLE_NAME, STATUS, STATUSNUM " _
-                        & " FROM ""USER"" WHERE (STATUSNUM = 0)", New OleDb.OleDbConnection(CurrentConnectionString))
+                        & " FROM ""USER"" WHERE (STATUSNUM = 0)", Con)
                     da.Fill(myUserDataTable)
                     CurrentUserCount = myUserDataTable.Rows.Count
                 End Using
@@ -138,6 +138,7 @@ Partial Public Class frmImpactReportDesigner
         ' After the user's role is known: the report list it shows (and the wizard it offers on an empty one) opens
         ' reports as far as the role allows.
         LoadPreferences()
+        Return MyDialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             LogError.Write(ex, "LoginToACTDatabase")
         End Try
@@ -184,6 +185,8 @@ Partial Public Class frmImpactReportDesigner
                 Dim progress As New Threading.Thread(AddressOf ShowContinuousProgressBar)
                 progress.Start()
 
+                Try
+
                 Dim XtraReportACT As New Gallanex.Common.Reporting.Gallanex.ReportDesigner.XtraReportACT()
                 XtraReportACT.LoadLayout(RepxFileName)
                 XtraReportACT.ReportPath = RepxFileName
@@ -213,12 +216,14 @@ Partial Public Class frmImpactReportDesigner
                     LogError.Write(ex, "LoadRepxFile:ribbonForm")
                 End Try
 
+                Finally
                 Try
 
                     progress.Abort()
 
                 Catch ex As Exception
                     LogError.Write(ex, "progress:Abort")
+                End Try
                 End Try
 
             End If
@@ -427,9 +432,10 @@ Partial Public Class frmImpactReportDesigner
 
             If File.Exists(LayoutFileName) = True Then
 
-                Dim input As New FileStream(LayoutFileName, FileMode.Open, FileAccess.Read, FileShare.Read)
-                mGridEx.LoadLayoutFile(input)
-                input.Close()
+                Using input As New FileStream(LayoutFileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+                    mGridEx.LoadLayoutFile(input)
+                    input.Close()
+                End Using
 
                 ' Expand Groups
                 If PreferencesStandAlone.GetValue("UseCategory") = "TRUE" Then
