@@ -264,6 +264,7 @@ Partial Public Class frmImpactReportDesigner
                 rp.Dispose()
                 Return
             End If
+            rp.Dispose()
 
             ' Button2 makes No the default, so pressing Enter does not delete.
             If MessageBox.Show("Are you sure you want to delete the report named: '" & GridExReports.GetRow.DataRow("Reportname").ToString.Trim & "'?", My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -317,6 +318,8 @@ Partial Public Class frmImpactReportDesigner
                 rp.SaveLayout(dialogSave.FileName, True)
                 Me.RefreshReportsGrid(False)
             End If
+            dialogSave.Dispose()
+            rp.Dispose()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "DuplicateReports")
         End Try
