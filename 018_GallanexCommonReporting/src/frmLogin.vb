@@ -48,7 +48,7 @@ Public Class frmLogin
                     End If
                 End If
                 MessageBox.Show("Could not find the supplimental folder path. Please locate it on the next window.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                Dim folderDialog As FolderBrowserDialog = New FolderBrowserDialog
+                Using folderDialog As FolderBrowserDialog = New FolderBrowserDialog
                 folderDialog.Description = "Select the supplimental files folder"
                 folderDialog.RootFolder = Environment.SpecialFolder.MyComputer
                 folderDialog.ShowNewFolderButton = False
@@ -63,6 +63,7 @@ Public Class frmLogin
                 Else
                     Return String.Empty
                 End If
+                End Using
             End If
         End Get
     End Property
@@ -170,13 +171,13 @@ Public Class frmLogin
             ' setup connection string
             Dim tempConnectionString As String = "Provider=ACTOLEDB2.1;Data Source=" & PadFile & _
                 ";User ID=" & UserName & ";Password=" & Password & ";"
-            Dim dt As System.Data.DataTable = Nothing
+            Dim dt As System.Data.DataTable = New System.Data.DataTable
 
             ' obtain data table from ACT
             Dim adapt1 As OleDbDataAdapter
             Dim ACTConn As OleDbConnection = New OleDbConnection(tempConnectionString)
             adapt1 = New OleDbDataAdapter("SELECT * FROM Contact", ACTConn)
-            adapt1.Fill(ACTDatabaseConfig)
+            adapt1.Fill(dt)
             Return dt
         Catch ex As Exception
             Throw ex

@@ -35,7 +35,7 @@ Public Class paneDesigner
                     ' then throws, and the property ends with the empty string.
                     If username = String.Empty Then username = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ACT\", "LastUser", "").ToString
                 End If
-                Return "Provider=ACTOLEDB2.1;Data Source=" & dbfile & ";User ID=" & username & ";Password=" & password & ";Connect Timeout=" & cTimeout
+                Return "Provider=ACTOLEDB2.1;Data Source=" & QuoteConnValue(dbfile) & ";User ID=" & QuoteConnValue(username) & ";Password=" & QuoteConnValue(password) & ";Connect Timeout=" & cTimeout
             Catch ex As Exception
                 LogError.Write(ex, "get_ConnectString:New")
             End Try
@@ -465,4 +465,10 @@ Public Class paneDesigner
         OpenDatabase()
     End Sub
 
+    Private Shared Function QuoteConnValue(ByVal value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny(New Char() {";"c, "="c, """"c, "'"c}) < 0 Then
+            Return value
+        End If
+        Return """" + value.Replace("""", """""") + """"
+    End Function
 End Class

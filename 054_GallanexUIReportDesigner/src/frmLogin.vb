@@ -51,7 +51,7 @@ Public Class frmLogin
                     MessageBox.Show("Could not find the supplimental folder path. Please locate it on the next window.", _
                                     "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-                    Dim fbd As New System.Windows.Forms.FolderBrowserDialog()
+                    Using fbd As New System.Windows.Forms.FolderBrowserDialog()
                     fbd.Description = "Select the supplimental files folder"
                     fbd.RootFolder = Environment.SpecialFolder.MyComputer
                     fbd.ShowNewFolderButton = False
@@ -66,6 +66,7 @@ Public Class frmLogin
                         ' on the next read.
                         Return String.Empty
                     End If
+                    End Using
                 Else
                     Return Me.Preferences.GetValue("SuppFolderPath." & CurrentDatabase)
                 End If
@@ -167,12 +168,12 @@ Public Class frmLogin
                                     ";User ID=" & _
                                     UserName & ";Password=" & Password & ";"
 
-            Dim dt As DataTable = Nothing
+            Dim dt As DataTable = New DataTable
             Dim cn As OleDb.OleDbConnection = New OleDb.OleDbConnection(CStr(ConnectionString))
             Dim da As OleDb.OleDbDataAdapter
             da = New OleDb.OleDbDataAdapter("SELECT * FROM Contact", cn)
 
-            da.Fill(ACTDatabaseConfig)
+            da.Fill(dt)
 
             Return dt
 
@@ -198,8 +199,8 @@ Public Class frmLogin
             ' pad file, and its return value is discarded.
             Me.getConnectionString()
 
-            Me.ConnectionString = "Provider=ACTOLEDB2.1;Data Source=" & PadFile & ";User ID=" & UsernameTextBox.Text.Trim & _
-            ";Password=" & PasswordTextBox.Text.Trim & ";"
+            Me.ConnectionString = "Provider=ACTOLEDB2.1;Data Source=" & QuoteConnValue(PadFile) & ";User ID=" & QuoteConnValue(UsernameTextBox.Text.Trim) & _
+            ";Password=" & QuoteConnValue(PasswordTextBox.Text) & ";"
             ' A fresh table means a failed attempt leaves it empty rather than holding rows from
             ' an earlier login.
             ACTDatabaseConfig = New DataTable
@@ -311,4 +312,10 @@ Public Class frmLogin
 
 
 
+    Private Shared Function QuoteConnValue(ByVal value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny(New Char() {";"c, "="c, """"c, "'"c}) < 0 Then
+            Return value
+        End If
+        Return """" + value.Replace("""", """""") + """"
+    End Function
 End Class

@@ -35,7 +35,7 @@ Public Class frmLogin
 				Return strActConfigValues
 			Else
                 MessageBox.Show("Could not find the supplimental folder path. Please locate it on the next window.", "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-				Dim objbrowsfolder As FolderBrowserDialog = New FolderBrowserDialog()
+				Using objbrowsfolder As FolderBrowserDialog = New FolderBrowserDialog()
 
                 objbrowsfolder.Description = "Select the supplimental files folder"
                 objbrowsfolder.RootFolder = Environment.SpecialFolder.MyComputer
@@ -47,6 +47,7 @@ Public Class frmLogin
                 Else
                     Return String.Empty
                 End If
+                End Using
             End If
         End Get
     End Property
@@ -121,12 +122,12 @@ Public Class frmLogin
             Dim ConnectionString As String = "Provider=ACTOLEDB2.1;Data Source=" & PadFile & ";" & _
                 "User ID=" & UserName & ";Password=" & Password & ";"
 
-            Dim dt As System.Data.DataTable = Nothing
+            Dim dt As System.Data.DataTable = New System.Data.DataTable
 
             Dim oleConnection As New System.Data.OleDb.OleDbConnection(ConnectionString)
             Dim oledbadapter As New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Contact", oleConnection)
 
-            oledbadapter.Fill(ACTDatabaseConfig)
+            oledbadapter.Fill(dt)
             Return dt
         Catch ex As Exception
             Throw ex
@@ -146,9 +147,9 @@ Public Class frmLogin
             ' Called only for its side effects: it sets CurrentDatabase and ServerPath from the
             ' pad file, which SupplementalFilePath needs later. Its returned string is not used.
             getConnectionString()
-            ' Both fields are trimmed, so leading or trailing spaces in a password are never sent.
-            ConnectionString = "Provider=ACTOLEDB2.1;Data Source=" & PadFile & ";" & _
-                "User ID=" & UsernameTextBox.Text.Trim & ";Password=" & PasswordTextBox.Text.Trim & ";"
+            ' The user name is trimmed, but the password is sent exactly as typed.
+            ConnectionString = "Provider=ACTOLEDB2.1;Data Source=" & QuoteConnValue(PadFile) & ";" & _
+                "User ID=" & QuoteConnValue(UsernameTextBox.Text.Trim) & ";Password=" & QuoteConnValue(PasswordTextBox.Text) & ";"
 
             ' A new table for each attempt, so rows from an earlier attempt do not pile up in the
             ' settings that SupplementalFilePath reads.
@@ -233,4 +234,10 @@ Public Class frmLogin
         Return String.Empty
     End Function
 
+    Private Shared Function QuoteConnValue(ByVal value As String) As String
+        If value Is Nothing OrElse value.IndexOfAny(New Char() {";"c, "="c, """"c, "'"c}) < 0 Then
+            Return value
+        End If
+        Return """" + value.Replace("""", """""") + """"
+    End Function
 End Class
