@@ -38,13 +38,14 @@ Public Class frmReportTable
 #Region " ListBox Events "
 
     ''' <summary>
-    ''' Double-click accepts at once and skips the empty-name check and the overwrite prompt in
-    ''' uiBtnOK_Click.
+    ''' Double-click on a selected item accepts through the empty-name check and the overwrite
+    ''' prompt in uiBtnOK_Click.
     ''' </summary>
     Private Sub lstParentTable_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstParentTable.DoubleClick
 
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
+        If Me.lstParentTable.SelectedItem IsNot Nothing Then
+            Me.uiBtnOK_Click(sender, e)
+        End If
 
     End Sub
 
@@ -180,11 +181,11 @@ Public Class frmReportTable
             ' The folder is joined without a separator, so it must end with one. For example,
             ' "C:\Reports\" plus " Sales " gives "C:\Reports\Sales.repx". EndsWith is
             ' case-sensitive, so "Sales.REPX" becomes "Sales.REPX.repx".
-            ReportNameandPath = Me.CurrentReportsFolder + IIf(Me.txtReportName.Text.Trim.EndsWith(".repx"), Me.txtReportName.Text, Me.txtReportName.Text.Trim + ".repx")
+            ReportNameandPath = Me.CurrentReportsFolder + IIf(Me.txtReportName.Text.Trim.EndsWith(".repx"), Me.txtReportName.Text.Trim, Me.txtReportName.Text.Trim + ".repx")
             If File.Exists(ReportNameandPath) Then
                 ' No is the default button, so pressing Enter does not replace the file. Any
                 ' answer but Yes returns to the name box.
-                If MessageBox.Show(Me.txtReportName.Text.Trim + ".repx already exists.                     " + ControlChars.Cr + "Do you want to replace it?", My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
+                If MessageBox.Show(Path.GetFileName(ReportNameandPath) + " already exists.                     " + ControlChars.Cr + "Do you want to replace it?", My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
                     Me.txtReportName.Focus()
                     Me.DialogResult = Windows.Forms.DialogResult.None
                     Exit Sub
@@ -213,7 +214,7 @@ Public Class frmReportTable
     ''' </summary>
     Public ReadOnly Property getReportName() As String
         Get
-            Return IIf(Me.txtReportName.Text.Trim.EndsWith(".repx"), Me.txtReportName.Text, Me.txtReportName.Text.Trim + ".repx")
+            Return IIf(Me.txtReportName.Text.Trim.EndsWith(".repx"), Me.txtReportName.Text.Trim, Me.txtReportName.Text.Trim + ".repx")
         End Get
     End Property
 
