@@ -64,6 +64,7 @@ Partial Public Class frmWizard
         cboMultiColumnMode.Items.Add(DevExpress.XtraReports.UI.MultiColumnMode.UseColumnCount)
         cboMultiColumnMode.Items.Add(DevExpress.XtraReports.UI.MultiColumnMode.UseColumnWidth)
 
+        cboMultiColumnLayout.Items.Clear()
         cboMultiColumnLayout.Items.Add(DevExpress.XtraPrinting.ColumnLayout.AcrossThenDown)
         cboMultiColumnLayout.Items.Add(DevExpress.XtraPrinting.ColumnLayout.DownThenAcross)
 
@@ -347,7 +348,7 @@ Partial Public Class frmWizard
         Get
             ' "Sales" becomes "Sales.repx", while "Sales.repx" is returned unchanged. The check is
             ' case-sensitive, so "Sales.REPX" becomes "Sales.REPX.repx".
-            Return IIf(txtReportName.Text.Trim.EndsWith(".repx") = True, txtReportName.Text, txtReportName.Text.Trim & ".repx")
+            Return IIf(txtReportName.Text.Trim.EndsWith(".repx") = True, txtReportName.Text.Trim, txtReportName.Text.Trim & ".repx")
         End Get
     End Property
 
@@ -435,7 +436,7 @@ Partial Public Class frmWizard
 
     Public ReadOnly Property getMultiColumnLayout() As DevExpress.XtraPrinting.ColumnLayout
         Get
-            If cboMultiColumnLayout.SelectedValue = Nothing Then Return DevExpress.XtraPrinting.ColumnLayout.AcrossThenDown
+            If cboMultiColumnLayout.SelectedItem Is Nothing Then Return DevExpress.XtraPrinting.ColumnLayout.AcrossThenDown
             Return CInt(cboMultiColumnLayout.SelectedItem)
         End Get
     End Property
