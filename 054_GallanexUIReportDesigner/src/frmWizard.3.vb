@@ -131,13 +131,13 @@ Partial Public Class frmWizard
                     Exit Sub
                 Else
                     ' The file name is the reports folder plus the name with ".repx" added when
-                    ' missing. For example, "Sales " becomes "Sales.repx", while "Sales.repx" is
-                    ' kept exactly as typed, untrimmed.
-                    ReportNameandPath = CurrentReportsFolder + IIf(txtReportName.Text.Trim.EndsWith(".repx"), txtReportName.Text, txtReportName.Text.Trim + ".repx")
+                    ' missing. For example, "Sales " becomes "Sales.repx", and " Sales.repx"
+                    ' becomes "Sales.repx".
+                    ReportNameandPath = CurrentReportsFolder + IIf(txtReportName.Text.Trim.EndsWith(".repx"), txtReportName.Text.Trim, txtReportName.Text.Trim + ".repx")
                     If System.IO.File.Exists(ReportNameandPath) Then
                         ' The default button is No, so pressing Enter does not replace an existing
                         ' report. Yes just goes on to the finished page; nothing is written here.
-                        If System.Windows.Forms.MessageBox.Show(txtReportName.Text.Trim + ".repx" + " already exists.                     " + vbCr + "Do you want to replace it?", My.Application.Info.ProductName, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation, System.Windows.Forms.MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                        If System.Windows.Forms.MessageBox.Show(System.IO.Path.GetFileName(ReportNameandPath) + " already exists.                     " + vbCr + "Do you want to replace it?", My.Application.Info.ProductName, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation, System.Windows.Forms.MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                         Else
                             txtReportName.Focus()
                             _iCurrentPanel = 7
