@@ -105,9 +105,10 @@ Public Class TreeTest
             tmpNode = lstChildrenSelected.SelectedNode
             If tmpNode.PrevNode IsNot Nothing Then
                 ' The clone goes in front of the previous sibling before the original is removed.
-                ' A top-level node has no Parent, so this throws, the error is logged, and nothing
-                ' moves.
-                tmpNode.Parent.Nodes.Insert(tmpNode.Index - 1, CType(tmpNode.Clone, TreeNode))
+                ' A top-level node moves among the tree's own nodes.
+                Dim tmpSiblings As TreeNodeCollection = lstChildrenSelected.Nodes
+                If tmpNode.Parent IsNot Nothing Then tmpSiblings = tmpNode.Parent.Nodes
+                tmpSiblings.Insert(tmpNode.Index - 1, CType(tmpNode.Clone, TreeNode))
                 tmpNode.Remove()
             End If
         Catch ex As Exception
@@ -123,7 +124,9 @@ Public Class TreeTest
                 ' The original node is still in the collection, so the clone goes after the next
                 ' sibling. Removing the original then shifts the clone left. For example, a node
                 ' at 0 with a sibling at 1 gets its clone at 2 and ends at 1.
-                tmpNode.Parent.Nodes.Insert(tmpNode.Index + 2, CType(tmpNode.Clone, TreeNode))
+                Dim tmpSiblings As TreeNodeCollection = lstChildrenSelected.Nodes
+                If tmpNode.Parent IsNot Nothing Then tmpSiblings = tmpNode.Parent.Nodes
+                tmpSiblings.Insert(tmpNode.Index + 2, CType(tmpNode.Clone, TreeNode))
                 tmpNode.Remove()
             End If
         Catch ex As Exception

@@ -85,14 +85,15 @@ Partial Public Class frmWizard
     Private Sub uiBtnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnMoveUp.Click
         Try 'move the selected node up 1 (-1)
             Dim oNode As TreeNode = lstChildrenSelected.SelectedNode
-            ' Moves work only for nodes inside a group, since a top-level node has Parent Nothing
-            ' and the exception is only logged. The PrevNode check leaves the first child where it
-            ' is.
+            ' Moves work for top-level groups and for nodes inside a group. The PrevNode check
+            ' leaves the first child where it is.
             If oNode.PrevNode IsNot Nothing Then
                 ' Inserting at Index - 1 pushes the original one slot down before it is removed: a
                 ' node at 2 gives clone at 1 and original at 3, and the clone ends at 1. Clone
                 ' copies the child nodes too, so a moved node keeps its subtree.
-                oNode.Parent.Nodes.Insert(oNode.Index - 1, CType(oNode.Clone, TreeNode))
+                Dim oSiblings As TreeNodeCollection = lstChildrenSelected.Nodes
+                If oNode.Parent IsNot Nothing Then oSiblings = oNode.Parent.Nodes
+                oSiblings.Insert(oNode.Index - 1, CType(oNode.Clone, TreeNode))
                 oNode.Remove()
             End If
         Catch ex As Exception
@@ -107,7 +108,9 @@ Partial Public Class frmWizard
                 ' Index + 2 counts the original, which is still in place: with the node at 1 and
                 ' its next sibling at 2, the clone goes to 3. Removing the original then leaves
                 ' the sibling at 1 and the clone at 2.
-                oNode.Parent.Nodes.Insert(oNode.Index + 2, CType(oNode.Clone, TreeNode))
+                Dim oSiblings As TreeNodeCollection = lstChildrenSelected.Nodes
+                If oNode.Parent IsNot Nothing Then oSiblings = oNode.Parent.Nodes
+                oSiblings.Insert(oNode.Index + 2, CType(oNode.Clone, TreeNode))
                 oNode.Remove()
             End If
         Catch ex As Exception
