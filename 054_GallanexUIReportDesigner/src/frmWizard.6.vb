@@ -295,7 +295,7 @@ Partial Public Class frmWizard
             If Not objLBSelected.Items.Contains(objLBAvail.SelectedItem) Then
                 objLBSelected.Items.Add(objLBAvail.SelectedItem)
             Else
-                MessageBox.Show(objLBAvail.SelectedItem + " is already in the list", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(objLBAvail.GetItemText(objLBAvail.SelectedItem) & " is already in the list", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
             uiBtnNext.Focus()
@@ -359,7 +359,7 @@ Partial Public Class frmWizard
             If Not objLBSelected.Items.Contains(objLBAvail.SelectedItem) Then
                 objLBSelected.Items.Add(objLBAvail.SelectedItem)
             Else
-                MessageBox.Show(objLBAvail.SelectedItem + " is already in the list", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(objLBAvail.GetItemText(objLBAvail.SelectedItem) & " is already in the list", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
             LogError.Write(ex, "uiBtnAdd2_Click")
