@@ -317,6 +317,11 @@ Public Class DynamicLibraries
         Next BadCharacter
         Return StripInvalidCharacters
     End Function
+    Private Shared Function ToIdentifier(ByVal Name As String) As String
+        Dim Result As String = Name.Replace("[", "").Replace("]", "").Replace("{", "").Replace("}", "").Replace(";", "")
+        If Result.Length > 0 AndAlso Char.IsDigit(Result(0)) Then Result = "_" & Result
+        Return Result
+    End Function
 
     ''' <summary>
     ''' Create the Opportunity Class VB Code for the Opportunity object. Adds Accessor Methods for each Attribute in the database table.
@@ -459,13 +464,13 @@ Public Class DynamicLibraries
             Dim FieldsCollection As Act.Framework.ComponentModel.DBFieldDescriptor() = CType(HostFramework.Opportunities, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors
             For Each Field As Object In FieldsCollection
                 'Description=Display Name
-                Dim Description As String = StripInvalidCharacters(Field.DisplayName, "")
+                Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A property named Opportunity would clash with the private field of that name in
                 ' the generated class. The test is done in upper case because VB names ignore
                 ' case.
                 If Not Description.ToUpper = "OPPORTUNITY" Then
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append("        <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append("        <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
                     ' The ReadOnly keyword here and the If before the Set block both test
                     ' IsReadOnly and must stay in step. A ReadOnly property with a Set block, or a
                     ' plain property without one, does not compile.
@@ -601,12 +606,12 @@ Public Class DynamicLibraries
             Dim FieldsCollection As Act.Framework.Groups.GroupFieldDescriptor() = HostFramework.Groups.GetGroupFieldDescriptors
             For Each Field As Act.Framework.Groups.GroupFieldDescriptor In FieldsCollection
                 'Description=Display Name
-                Dim Description As String = StripInvalidCharacters(Field.DisplayName, "")
+                Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A field whose stripped display name is Group, in any letter case, gets no
                 ' property.
                 If Not Description.ToUpper = "GROUP" Then
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
@@ -729,12 +734,12 @@ Public Class DynamicLibraries
             Dim FieldsCollection As Act.Framework.Companies.CompanyFieldDescriptor() = HostFramework.Companies.GetCompanyFieldDescriptors
             For Each Field As Act.Framework.Companies.CompanyFieldDescriptor In FieldsCollection
                 'Description=Display Name
-                Dim Description As String = StripInvalidCharacters(Field.DisplayName, "")
+                Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A property named Company would clash with the private Company field; VB names
                 ' ignore case, hence the upper-case test.
                 If Not Description.ToUpper = "COMPANY" Then
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
@@ -887,12 +892,12 @@ Public Class DynamicLibraries
                     Status = ""
                 End If
                 'Description=Display Name
-                Dim Description As String = StripInvalidCharacters(Field.DisplayName, "")
+                Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A property named Contact would clash with the private Contact field; VB names
                 ' ignore case, hence the upper-case test.
                 If Not Description.ToUpper = "CONTACT" Then
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
@@ -944,9 +949,7 @@ Public Class DynamicLibraries
         myCodeString.Append("    End Sub" & System.Environment.NewLine)
 
         myCodeString.Append("    Public Sub Create(byval ActivityType as String)" & System.Environment.NewLine)
-        ' The activity returned by CreateActivity is not kept, so Me.Activity still refers to the
-        ' record given to the constructor.
-        myCodeString.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType))" & System.Environment.NewLine)
+        myCodeString.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType)).Update()" & System.Environment.NewLine)
         myCodeString.Append("    End Sub" & System.Environment.NewLine)
         ' Finish the Class
         myCodeString.Append("End Class" & System.Environment.NewLine)

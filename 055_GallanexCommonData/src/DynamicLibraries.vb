@@ -218,7 +218,7 @@ Public Class DynamicLibraries
                 Case Act.Framework.Database.FieldDataType.Image
                     ReturnValue = " As Object"
                 Case Act.Framework.Database.FieldDataType.Blob
-                    ReturnValue = " As DateTime"
+                    ReturnValue = " As Object"
                 Case Act.Framework.Database.FieldDataType.WordFixed
                     ReturnValue = " As String"
                 Case Act.Framework.Database.FieldDataType.BooleanCheckbox
@@ -281,6 +281,11 @@ Public Class DynamicLibraries
             Str = Str.Replace(CStr(item), ReplacmentCharacter)
         Next
         Return Str
+    End Function
+    Private Shared Function ToIdentifier(ByVal Name As String) As String
+        Dim Result As String = Name.Replace("[", "").Replace("]", "").Replace("{", "").Replace("}", "").Replace(";", "")
+        If Result.Length > 0 AndAlso Char.IsDigit(Result(0)) Then Result = "_" & Result
+        Return Result
     End Function
 #Region "Class Models"
     ''' <summary>
@@ -415,7 +420,7 @@ Public Class DynamicLibraries
             For Each FieldDescriptor As Object In CType(HostFramework.Opportunities, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors()
                 ' With "" as the replacement, the property name is the display name with spaces
                 ' and punctuation removed.
-                Dim strDisplayName As String = StripInvalidCharacters(FieldDescriptor.DisplayName, "")
+                Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(FieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Opportunity, in any case, is left out. VB names
                 ' are case-insensitive, so such a property would share its name with the private
                 ' Opportunity member.
@@ -423,7 +428,7 @@ Public Class DynamicLibraries
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
                     ' The Description attribute keeps the display name exactly as it was before
                     ' stripping.
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & FieldDescriptor.DisplayName & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
                     ' ReadOnly is written here only when IsReadOnly is true, and the Set block
                     ' below is written only when it is false. Both decisions must come from the
                     ' same flag. VB rejects a ReadOnly property that has a Set, and also a plain
@@ -545,12 +550,12 @@ Public Class DynamicLibraries
             ' where it is, and End Class is still appended.
             For Each DBFieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetGroupFieldDescriptors()
 
-                Dim strDisplayName As String = StripInvalidCharacters(DBFieldDescriptor.DisplayName, "")
+                Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(DBFieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Group, in any case, is not turned into a
                 ' property.
                 If strDisplayName.ToUpper <> "GROUP" Then
                     Dim strFieldType As String = GetAsString(DBFieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & DBFieldDescriptor.DisplayName & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(DBFieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
 
                     ReturnValue.Append("    Public " & IIf(DBFieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
 
@@ -664,12 +669,12 @@ Public Class DynamicLibraries
 
             For Each FieldDescriptor As Act.Framework.Companies.CompanyFieldDescriptor In HostFramework.Companies.GetCompanyFieldDescriptors()
 
-                Dim strDisplayName As String = StripInvalidCharacters(FieldDescriptor.DisplayName, "")
+                Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(FieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Company is skipped, because a property of that
                 ' name would share its name with the private Company member.
                 If strDisplayName.ToUpper <> "COMPANY" Then
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & FieldDescriptor.DisplayName & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
                     ReturnValue.Append("    Public " & IIf(FieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
                     ReturnValue.Append("        Get" & vbNewLine)
                     ReturnValue.Append("            Return GetValue(""" & FieldDescriptor.ColumnName & """)" & vbNewLine)
@@ -800,12 +805,12 @@ Public Class DynamicLibraries
             ' A failure while listing contact fields ends the property list at that point, and End
             ' Class is still appended.
             For Each FieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors()
-                Dim strDisplayName As String = StripInvalidCharacters(FieldDescriptor.DisplayName, "")
+                Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(FieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Contact is skipped, because a property of that
                 ' name would share its name with the private Contact member.
                 If strDisplayName.ToUpper <> "CONTACT" Then
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & FieldDescriptor.DisplayName & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
                     ReturnValue.Append("    Public " & IIf(FieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
                     ReturnValue.Append("        Get" & vbNewLine)
                     ReturnValue.Append("            Return GetValue(""" & FieldDescriptor.ColumnName & """)" & vbNewLine)
@@ -851,7 +856,7 @@ Public Class DynamicLibraries
         ReturnValue.Append("    End Sub" & vbNewLine)
 
         ReturnValue.Append("    Public Sub Create(byval ActivityType as String)" & vbNewLine)
-        ReturnValue.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType))" & vbNewLine)
+        ReturnValue.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType)).Update()" & vbNewLine)
         ReturnValue.Append("    End Sub" & vbNewLine)
 
         ReturnValue.Append("End Class" & vbNewLine)

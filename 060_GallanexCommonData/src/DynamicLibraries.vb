@@ -370,6 +370,11 @@ Public Class DynamicLibraries
         Return sResult
 
     End Function
+    Private Shared Function ToIdentifier(ByVal Name As String) As String
+        Dim Result As String = Name.Replace("[", "").Replace("]", "").Replace("{", "").Replace("}", "").Replace(";", "")
+        If Result.Length > 0 AndAlso Char.IsDigit(Result(0)) Then Result = "_" & Result
+        Return Result
+    End Function
 
     ''' <summary>
     ''' This builds the source of the Opportunity wrapper class: fixed members first, then one
@@ -518,7 +523,7 @@ Public Class DynamicLibraries
             ' name, which the compiler rejects.
             For Each cField As Act.Framework.ComponentModel.DBFieldDescriptor In HostFramework.Opportunities.GetFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
-                sFieldName = StripInvalidCharacters(sFieldName, "")
+                sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
                 ' The class already holds a private field named Opportunity, and VB
                 ' identifiers ignore case. A property stripped to "Opportunity" in any casing
                 ' would duplicate that field, so the comparison is made upper-case.
@@ -671,7 +676,7 @@ Public Class DynamicLibraries
 
             For Each cField As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetGroupFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
-                sFieldName = StripInvalidCharacters(sFieldName, "")
+                sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
                 ' A field whose display name strips to "Group" in any casing is left out of
                 ' the generated properties.
                 If sFieldName.ToUpper <> "GROUP" Then
@@ -805,7 +810,7 @@ Public Class DynamicLibraries
 
             For Each cField As Act.Framework.Companies.CompanyFieldDescriptor In HostFramework.Companies.GetCompanyFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
-                sFieldName = StripInvalidCharacters(sFieldName, "")
+                sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
                 ' The class already holds a private field named Company, and VB identifiers
                 ' ignore case, so a field whose display name strips to "Company" in any casing
                 ' is left out.
@@ -965,7 +970,7 @@ Public Class DynamicLibraries
             For Each cField As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors
                 Dim sFieldName As String
                 sFieldName = cField.DisplayName
-                sFieldName = StripInvalidCharacters(sFieldName, "")
+                sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
                 ' The class already holds a private field named Contact, and VB identifiers
                 ' ignore case, so a field whose display name strips to "Contact" in any casing
                 ' is left out.
@@ -1034,7 +1039,7 @@ Public Class DynamicLibraries
         sbTemp.Append("    Public Sub Create(byval ActivityType as String)" & vbNewLine)
         ' The type name is looked up with GetActivityType before CreateActivity is called, so
         ' the name must match an activity type the database knows.
-        sbTemp.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType))" & vbNewLine)
+        sbTemp.Append("        me.HostFramework.Activities.CreateActivity(Me.HostFramework.Activities.GetActivityType(ActivityType)).Update()" & vbNewLine)
         sbTemp.Append("    End Sub" & vbNewLine)
         sbTemp.Append("End Class" & vbNewLine)
         Return sbTemp.ToString
