@@ -781,6 +781,7 @@ Public Class SQL
             If Guid <> Nothing Then
                 defaultWhere = defaultWhere & IIf(defaultWhere = String.Empty, " ", IIf(defaultWhere = "WHERE  ", "", " AND ")) & " (" & CustomTableName & ".[" & CustomTableName & "ID] = '" & Guid.ToString & "')"
             End If
+            If defaultWhere = "WHERE  " Then defaultWhere = String.Empty
             Return SQL.getSQLDataSet(HostFramework, EntityDataMode, defaultSelect & " " & defaultFrom & " " & defaultWhere & " " & defaultOrder)
         Catch ex As Exception
             Throw ex
@@ -1275,9 +1276,9 @@ Public Class SQL
                                 Case "EDITDATE"
                                     fields = fields & ", " & ParentTableName & ".EDIT_DATE AS [" & ParentTableKeyName & " " & fEntry.DisplayName & "]"
                                 Case "CREATEUSERNAME"
-                                    fields = fields & ", " & ParentTableName & ".LAST_EDITED_BY AS [" & ParentTableKeyName & " " & fEntry.DisplayName & "]"
-                                Case "EDITUSERNAME"
                                     fields = fields & ", " & ParentTableName & ".RECORD_CREATOR AS [" & ParentTableKeyName & " " & fEntry.DisplayName & "]"
+                                Case "EDITUSERNAME"
+                                    fields = fields & ", " & ParentTableName & ".LAST_EDITED_BY AS [" & ParentTableKeyName & " " & fEntry.DisplayName & "]"
                                 Case "MANAGERUSERNAME"
                                     fields = fields & ", " & ParentTableName & ".RECORD_MANAGER AS [" & ParentTableKeyName & " " & fEntry.DisplayName & "]"
                                 Case Else
@@ -1366,9 +1367,9 @@ Public Class SQL
                                                         Case "EDITDATE"
                                                             fields = fields & ", CONTACT.EDIT_DATE AS [CONTACT " & d2.DisplayName & "]"
                                                         Case "CREATEUSERNAME"
-                                                            fields = fields & ", CONTACT.LAST_EDITED_BY AS [CONTACT " & d2.DisplayName & "]"
-                                                        Case "EDITUSERNAME"
                                                             fields = fields & ", CONTACT.RECORD_CREATOR AS [CONTACT " & d2.DisplayName & "]"
+                                                        Case "EDITUSERNAME"
+                                                            fields = fields & ", CONTACT.LAST_EDITED_BY AS [CONTACT " & d2.DisplayName & "]"
                                                         Case "MANAGERUSERNAME"
                                                             fields = fields & ", CONTACT.RECORD_MANAGER AS [CONTACT " & d2.DisplayName & "]"
                                                         Case Else
@@ -1505,6 +1506,8 @@ Public Class SQL
             Next
             Return fields
         Catch ex As Exception
+            LogError.Write(ex, "GetRelationsFromACTSpillOverTables")
+            Throw ex
         End Try
         Return String.Empty
     End Function
@@ -1611,15 +1614,15 @@ Public Class SQL
 
                                             ElseIf d.TableName.StartsWith("CUST_ContactsTable2") = True Then
                                                 If myFields = String.Empty Then
-                                                    myFields = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                                    myFields = " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
                                                 End If
-                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
+                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
 
                                             ElseIf d.TableName.StartsWith("CUST_ContactsTable3") = True Then
                                                 If myFields = String.Empty Then
-                                                    myFields = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                                    myFields = " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
                                                 End If
-                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
+                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
 
                                             End If
                                         Case GallanexEnumorators.EntityDataMode.ACTOLEDB2
@@ -1631,15 +1634,15 @@ Public Class SQL
 
                                             ElseIf d.TableName.StartsWith("CUST_ContactsTable2") = True Then
                                                 If myFields = String.Empty Then
-                                                    myFields = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                                    myFields = " CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
                                                 End If
-                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
+                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
 
                                             ElseIf d.TableName.StartsWith("CUST_ContactsTable3") = True Then
                                                 If myFields = String.Empty Then
-                                                    myFields = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                                    myFields = " CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
                                                 End If
-                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
+                                                myFields = myFields & IIf(myFields = String.Empty, "", ",") & " CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & d.DisplayName & "] AS [CONTACT " & d.DisplayName & "]"
 
                                             End If
                                         Case Else
@@ -1694,7 +1697,7 @@ Public Class SQL
             If ChildEntityName Is Nothing = False Then
                 WhereClause = WhereClause & IIf(WhereClause.Length = 0, "", " AND ") & CustomTableName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
             End If
-            WhereClause = "WHERE  " & WhereClause
+            If WhereClause.Length > 0 Then WhereClause = "WHERE  " & WhereClause
             DS = New DataSet
             DS = SQL.getSQLDataSet(HostFramework, EntityDataMode, SelectClause & " " & FromClause & " " & WhereClause & " " & sOrder)
 
@@ -1743,7 +1746,7 @@ Public Class SQL
             If ChildEntityName Is Nothing = False Then
                 WhereClause = WhereClause & IIf(WhereClause.Length = 0, "", " AND ") & CustomTableName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
             End If
-            WhereClause = "WHERE  " & WhereClause
+            If WhereClause.Length > 0 Then WhereClause = "WHERE  " & WhereClause
             DS = New DataSet
             DS = SQL.getSQLDataSet(HostFramework, EntityDataMode, SelectClause & " " & FromClause & " " & WhereClause & " " & sOrder)
 

@@ -273,6 +273,7 @@ Public Class SQL
                 IIf(sWhereString = String.Empty, " ", IIf(sWhereString = "WHERE  ", "", " AND ")) & _
                 " (" & scViewNameCustomTable & ".[" & scViewNameCustomTable & "ID] = '" & Guid.ToString & "')"
             End If
+            If sWhereString = "WHERE  " Then sWhereString = String.Empty
             Return getSQLDataSet(HostFramework, EntityDataMode, SelectString + " " + FromString + " " + sWhereString + " " + sOrderString)
         Catch ex As Exception
             Throw ex
@@ -577,9 +578,9 @@ Public Class SQL
                                 Case Is = "EDITDATE"
                                     ReturnString = ReturnString & ", " & ViewName & ".EDIT_DATE AS [" & KeyField & " " & dbf.DisplayName & "]"
                                 Case Is = "CREATEUSERNAME"
-                                    ReturnString = ReturnString & ", " & ViewName & ".LAST_EDITED_BY AS [" & KeyField & " " & dbf.DisplayName & "]"
-                                Case Is = "EDITUSERNAME"
                                     ReturnString = ReturnString & ", " & ViewName & ".RECORD_CREATOR AS [" & KeyField & " " & dbf.DisplayName & "]"
+                                Case Is = "EDITUSERNAME"
+                                    ReturnString = ReturnString & ", " & ViewName & ".LAST_EDITED_BY AS [" & KeyField & " " & dbf.DisplayName & "]"
                                 Case Is = "MANAGERUSERNAME"
                                     ReturnString = ReturnString & ", " & ViewName & ".RECORD_MANAGER AS [" & KeyField & " " & dbf.DisplayName & "]"
                                 Case Else
@@ -658,9 +659,9 @@ Public Class SQL
                                                         Case Is = "EDITDATE"
                                                             ReturnString = ReturnString & ", CONTACT.EDIT_DATE AS [CONTACT " & dbf.DisplayName & "]"
                                                         Case Is = "CREATEUSERNAME"
-                                                            ReturnString = ReturnString & ", CONTACT.LAST_EDITED_BY AS [CONTACT " & dbf.DisplayName & "]"
-                                                        Case Is = "EDITUSERNAME"
                                                             ReturnString = ReturnString & ", CONTACT.RECORD_CREATOR AS [CONTACT " & dbf.DisplayName & "]"
+                                                        Case Is = "EDITUSERNAME"
+                                                            ReturnString = ReturnString & ", CONTACT.LAST_EDITED_BY AS [CONTACT " & dbf.DisplayName & "]"
                                                         Case Is = "MANAGERUSERNAME"
                                                             ReturnString = ReturnString & ", CONTACT.RECORD_MANAGER AS [CONTACT " & dbf.DisplayName & "]"
                                                         Case Else
@@ -785,6 +786,8 @@ Public Class SQL
             Next
             Return scTempTable
         Catch ex As Exception
+            LogError.Write(ex, "GetRelationsFromACTSpillOverTables")
+            Throw ex
         End Try
         Return String.Empty
     End Function
@@ -873,11 +876,11 @@ Public Class SQL
                                                 If FieldString = String.Empty Then FieldString = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
                                                 FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             ElseIf dbf.TableName.StartsWith("CUST_ContactsTable2") = True Then
-                                                If FieldString = String.Empty Then FieldString = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
-                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
+                                                If FieldString = String.Empty Then FieldString = " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
+                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             ElseIf dbf.TableName.StartsWith("CUST_ContactsTable3") = True Then
-                                                If FieldString = String.Empty Then FieldString = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
-                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
+                                                If FieldString = String.Empty Then FieldString = " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
+                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             Else
                                                 'don't include for now
                                             End If
@@ -886,11 +889,11 @@ Public Class SQL
                                                 If FieldString = String.Empty Then FieldString = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
                                                 FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 1 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             ElseIf dbf.TableName.StartsWith("CUST_ContactsTable2") = True Then
-                                                If FieldString = String.Empty Then FieldString = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
-                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
+                                                If FieldString = String.Empty Then FieldString = " CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
+                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             ElseIf dbf.TableName.StartsWith("CUST_ContactsTable3") = True Then
-                                                If FieldString = String.Empty Then FieldString = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
-                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
+                                                If FieldString = String.Empty Then FieldString = " CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
+                                                FieldString = FieldString & IIf(FieldString = String.Empty, "", ",") & " CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & dbf.DisplayName & "] AS [CONTACT " & dbf.DisplayName & "]"
                                             Else
                                                 'don't include for now
                                             End If
@@ -946,7 +949,7 @@ Public Class SQL
             If Not (ChildEntityName Is Nothing) Then
                 sWhere = sWhere & IIf(sWhere.Length = 0, "", " AND ") & RteViewName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
             End If
-            sWhere = "WHERE  " & sWhere
+            If sWhere.Length > 0 Then sWhere = "WHERE  " & sWhere
             'END: Build Where Clause
 
             Dim dsRteEntityItems As New DataSet
@@ -998,7 +1001,7 @@ Public Class SQL
             If Not (ChildEntityName Is Nothing) Then
                 sWhere = sWhere & IIf(sWhere.Length = 0, "", " AND ") & RteViewName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
             End If
-            sWhere = "WHERE  " & sWhere
+            If sWhere.Length > 0 Then sWhere = "WHERE  " & sWhere
             'END: Build Where Clause
             dsRteEntityItems = New DataSet
             dsRteEntityItems = getSQLDataSet(HostFramework, EntityDataMode, sSelect + " " + sFrom + " " + sWhere + " " + sOrder)

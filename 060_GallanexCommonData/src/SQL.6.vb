@@ -116,7 +116,8 @@ Partial Public Class SQL
 
         Catch ex As Exception
 
-            GetRelationsFromACTSpillOverTables = String.Empty
+            Gallanex.Common.Utilities.LogError.Write(ex, "GetRelationsFromACTSpillOverTables")
+            Throw ex
 
         End Try
     End Function
