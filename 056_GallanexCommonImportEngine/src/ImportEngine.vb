@@ -126,15 +126,17 @@ Partial Public Class ImportEngine
 
     Public Sub OpenAbout(ByVal Text As String)
         Try
-            Dim frmAbout As New frmAboutBox
-            frmAbout.ShowDialog(HostApplication)
+            Using frmAbout As New frmAboutBox
+                frmAbout.ShowDialog(HostApplication)
+            End Using
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "OpenAbout")
         End Try
     End Sub
 
     Public Sub OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad
-
+        RemoveHandler HostApplication.AfterLogon, AddressOf ACTAPP_AfterLogon
+        RemoveHandler HostApplication.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
     End Sub
 
 End Class
