@@ -120,13 +120,12 @@ Public Class Preferences_Custom
         Dim NeedSave As Boolean = False
         Try
 
-            ' Only the lookup is trimmed; a new row keeps the name exactly as passed.
             Dim tmpDR As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
 
             If tmpDR Is Nothing Then
 
                 Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oDataRow("PreferenceName") = AttributeName
+                oDataRow("PreferenceName") = AttributeName.Trim
                 oDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oDataRow)
                 NeedSave = True

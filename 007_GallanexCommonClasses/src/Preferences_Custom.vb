@@ -155,7 +155,7 @@ Public Class Preferences_Custom
 
             If oDataRow Is Nothing Then
                 oNewDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewDataRow("PreferenceName") = AttributeName
+                oNewDataRow("PreferenceName") = AttributeName.Trim
                 oNewDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oNewDataRow)
             Else

@@ -187,7 +187,7 @@ Public Class Preferences_Custom
             If oRow Is Nothing Then
                 'create new row
                 oRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oRow.Item("PreferenceName") = AttributeName
+                oRow.Item("PreferenceName") = AttributeName.Trim
                 oRow.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oRow)
             Else
