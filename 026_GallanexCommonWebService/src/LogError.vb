@@ -23,7 +23,7 @@ Friend NotInheritable Class LogError
 
             Dim sErrorString As String
             sErrorString = "GALLANEX.WebService" & _
-            " VERSION: = " & "AssemblyInfo.Version" & vbNewLine & _
+            " VERSION: = " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() & vbNewLine & _
             "FUNCTION: = " & CommandString & vbNewLine & _
             "TIME: = " & Now.ToString & vbNewLine & _
             "ACT VERSION: = " & "Unknown" & vbNewLine & _
@@ -39,14 +39,16 @@ Friend NotInheritable Class LogError
                 If Not Exists("C:\CLPDebug.txt") Then
                     ' Append creates the file but not its folder; if the folder is missing, the
                     ' inner Catch drops the entry and the dialog step still runs.
-                    Dim oWrite As FileStream = New FileStream _
+                    Using oWrite As FileStream = New FileStream _
                     (sErrorLogFileName, FileMode.Append, FileAccess.Write)
-                    Dim Tw As StreamWriter = New StreamWriter(oWrite)
+                    Using Tw As StreamWriter = New StreamWriter(oWrite)
 
                     Tw.BaseStream.Seek(0, SeekOrigin.End)  ' polite code 
                     Tw.WriteLine("-------------------------------------------")
                     Tw.WriteLine(sErrorString)
                     Tw.Close()
+                    End Using
+                    End Using
                 End If
             Catch ex1 As Exception
                 'can not write to the file, but we want to continue on, do not put an error handler here

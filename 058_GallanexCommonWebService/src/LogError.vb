@@ -6,7 +6,7 @@ Public NotInheritable Class LogError
     Public Shared Sub Write(ByVal ex As System.Exception, ByVal CommandString As String)
         Try
             Dim strEntry As String
-            strEntry = "GALLANEX.WebService VERSION: = AssemblyInfo.Version" & vbNewLine & _
+            strEntry = "GALLANEX.WebService VERSION: = " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString() & vbNewLine & _
                         "FUNCTION: = " & CommandString & vbNewLine & _
                         "TIME: = " & Now.ToString & vbNewLine & _
                         "ACT VERSION: = " & "Unknown" & vbNewLine & _
@@ -20,12 +20,14 @@ Public NotInheritable Class LogError
                 ' The log is appended only while C:\CLPDebug.txt is absent; Append creates the log
                 ' file if it is missing.
                 If Not System.IO.File.Exists("C:\CLPDebug.txt") Then
-                    Dim fs As FileStream = New FileStream("c:\ContactList LOG.txt", FileMode.Append, FileAccess.Write)
-                    Dim m_streamWriter As StreamWriter = New StreamWriter(fs)
+                    Using fs As FileStream = New FileStream("c:\ContactList LOG.txt", FileMode.Append, FileAccess.Write)
+                    Using m_streamWriter As StreamWriter = New StreamWriter(fs)
                     m_streamWriter.BaseStream.Seek(0, SeekOrigin.End)   ' Set the file pointer to the end of file
                     m_streamWriter.WriteLine("-------------------------------------------")
                     m_streamWriter.WriteLine(strEntry)
                     m_streamWriter.Close()
+                    End Using
+                    End Using
                 End If
             Catch ex2 As System.Exception
             End Try
