@@ -25,6 +25,7 @@ Friend Class contact
 
     Public Function save() As Boolean
         _ret.Update()
+        Return True
     End Function
     Public Function getvalue(fieldname As String) As Object
 
