@@ -683,7 +683,7 @@ Public Class DynamicLibraries
 
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & cField.DisplayName & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
@@ -819,7 +819,7 @@ Public Class DynamicLibraries
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
 
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & cField.DisplayName & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
@@ -977,7 +977,7 @@ Public Class DynamicLibraries
                 If sFieldName.ToUpper <> "CONTACT" Then
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & cField.DisplayName & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
