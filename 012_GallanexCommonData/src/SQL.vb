@@ -437,7 +437,7 @@ Public Class SQL
                     Throw New Exception("getSQLDataSet: WebService - Not supported at this time.")
             End Select
 
-            sSelectCommand = sSelectCommand.Replace("[", Chr(34)).Replace("]", Chr(34))
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim drCMD As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
 
             drCMD.CommandTimeout = 600
@@ -499,7 +499,7 @@ Public Class SQL
                     Throw New Exception("getSQLDataSet: WebService - Not supported at this time.")
             End Select
 
-            sSelectCommand = sSelectCommand.Replace("[", Chr(34)).Replace("]", Chr(34))
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
 
             Dim drCMD As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(ConnectString))
 
@@ -565,7 +565,7 @@ Public Class SQL
                     Throw New Exception("getSQLDataSet: WebService - Not supported at this time.")
             End Select
 
-            sSelectCommand = sSelectCommand.Replace("[", Chr(34)).Replace("]", Chr(34))
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
 
             Dim drCMD As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
 
@@ -608,7 +608,7 @@ Public Class SQL
                     Throw New Exception("getSQLDataSet: WebService - Not supported at this time.")
             End Select
 
-            sSelectCommand = sSelectCommand.Replace("[", Chr(34)).Replace("]", Chr(34))
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim drCMD As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
 
             drCMD.CommandTimeout = 600
@@ -1757,6 +1757,24 @@ Public Class SQL
         End Try
 
 
+    End Function
+
+    Private Shared Function QuoteBracketIdentifiers(sql As String) As String
+        Dim sb As New System.Text.StringBuilder(sql.Length)
+        Dim inLiteral As Boolean = False
+        Dim inBracket As Boolean = False
+        For Each c As Char In sql
+            If c = "'"c AndAlso Not inBracket Then
+                inLiteral = Not inLiteral
+                sb.Append(c)
+            ElseIf Not inLiteral AndAlso (c = "["c OrElse c = "]"c) Then
+                inBracket = (c = "["c)
+                sb.Append(Chr(34))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
     End Function
 
 

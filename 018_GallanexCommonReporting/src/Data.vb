@@ -260,7 +260,7 @@ Public Class Data
 
     Public Shared Function GetDataTable(ByVal CurrentConnectionString As String, ByVal SelectCommand As String, ByVal TableName As String) As System.Data.DataTable
         Try
-            SelectCommand = SelectCommand.Replace("[", """").Replace("]", """")
+            SelectCommand = Global.Gallanex.Common.Data.SQL.QuoteBracketIdentifiers(SelectCommand)
             Dim IsAccessDatabase As Boolean = True
             Using myConnection As New OleDbConnection(CurrentConnectionString)
                 Using myCommand As New OleDbCommand(SelectCommand, myConnection)

@@ -197,7 +197,7 @@ Public Class Data
     Public Shared Function GetDataTable(ByVal CurrentConnectionString As String, ByVal SelectCommand As String, ByVal TableName As String) As DataTable
         Try
 
-            SelectCommand = SelectCommand.Replace("[", """").Replace("]", """")
+            SelectCommand = Global.Gallanex.Common.Data.SQL.QuoteBracketIdentifiers(SelectCommand)
             Dim dsApproval As New DataTable(TableName)
             Dim cnApprover As New OleDbConnection(CurrentConnectionString)
             Dim cmApprover As New OleDbCommand(SelectCommand, cnApprover)

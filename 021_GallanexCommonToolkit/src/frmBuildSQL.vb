@@ -277,11 +277,13 @@ Public Class frmBuildSQL
     Private Function QuoteBracketIdentifiers(ByVal SQLString As String) As String
         Dim sb As System.Text.StringBuilder = New System.Text.StringBuilder(SQLString.Length)
         Dim inLiteral As Boolean = False
+        Dim inBracket As Boolean = False
         For Each c As Char In SQLString
-            If c = "'"c Then
+            If c = "'"c AndAlso Not inBracket Then
                 inLiteral = Not inLiteral
                 sb.Append(c)
             ElseIf (Not inLiteral) AndAlso (c = "["c OrElse c = "]"c) Then
+                inBracket = (c = "["c)
                 sb.Append(Chr(34))
             Else
                 sb.Append(c)

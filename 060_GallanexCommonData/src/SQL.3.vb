@@ -177,7 +177,7 @@ Partial Public Class SQL
             End Select
 
 
-            sSelectCommand = sSelectCommand.Replace("[", """").Replace("]", """")
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim command As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
             command.CommandTimeout = 6000
             Using adapter As New System.Data.OleDb.OleDbDataAdapter(command)
@@ -242,7 +242,7 @@ Partial Public Class SQL
             End Select
 
 
-            sSelectCommand = sSelectCommand.Replace("[", """").Replace("]", """")
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim command As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(ConnectString))
             command.CommandTimeout = 600
             Using adapter As New System.Data.OleDb.OleDbDataAdapter(command)
@@ -338,7 +338,7 @@ Partial Public Class SQL
             End Select
 
 
-            sSelectCommand = sSelectCommand.Replace("[", """").Replace("]", """")
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim command As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
             command.CommandTimeout = 600
             Using adapter As New System.Data.OleDb.OleDbDataAdapter(command)
@@ -372,7 +372,7 @@ Partial Public Class SQL
             oConnection = New System.Data.OleDb.OleDbConnection(ConnectString)
 
 
-            SelectCommand = SelectCommand.Replace("[", """").Replace("]", """")
+            SelectCommand = QuoteBracketIdentifiers(SelectCommand)
             Dim command As New System.Data.OleDb.OleDbCommand(SelectCommand, New System.Data.OleDb.OleDbConnection(ConnectString))
             command.CommandTimeout = 600
             Using adapter As New System.Data.OleDb.OleDbDataAdapter(command)
@@ -415,7 +415,7 @@ Partial Public Class SQL
             End Select
 
 
-            sSelectCommand = sSelectCommand.Replace("[", """").Replace("]", """")
+            sSelectCommand = QuoteBracketIdentifiers(sSelectCommand)
             Dim command As New System.Data.OleDb.OleDbCommand(sSelectCommand, New System.Data.OleDb.OleDbConnection(HostFramework.CurrentACTOLEDB2))
             command.CommandTimeout = 600
             Using adapter As New System.Data.OleDb.OleDbDataAdapter(command)
@@ -434,6 +434,24 @@ Partial Public Class SQL
 
         End Try
 
+    End Function
+
+    Public Shared Function QuoteBracketIdentifiers(sql As String) As String
+        Dim sb As New System.Text.StringBuilder(sql.Length)
+        Dim inLiteral As Boolean = False
+        Dim inBracket As Boolean = False
+        For Each c As Char In sql
+            If c = "'"c AndAlso Not inBracket Then
+                inLiteral = Not inLiteral
+                sb.Append(c)
+            ElseIf Not inLiteral AndAlso (c = "["c OrElse c = "]"c) Then
+                inBracket = (c = "["c)
+                sb.Append(""""c)
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
     End Function
 
 
