@@ -967,7 +967,7 @@ Public Class SQL
                     sSelectField = "[" & ParentEntityName.Trim & "].[ORGANIZER]"
 
                 Case "ACTIVITY DURATION".ToUpper
-                    sSelectField = "[" & ParentEntityName.Trim & "].[LOCATION]"
+                    sSelectField = "[" & ParentEntityName.Trim & "].[DURATION]"
 
                 Case Else
 

@@ -193,7 +193,7 @@ Partial Public Class SQL
                 Case "ACTIVITY SCHEDULEDBY" : sReturn = "[" & sEntityPeriodSpace.Trim & "].[ORGANIZER]"
                 Case "ACTIVITY SCHEDULEDFOR" : sReturn = "[" & sEntityPeriodSpace.Trim & "].[ORGANIZER]"
 
-                Case "ACTIVITY DURATION" : sReturn = "[" & sEntityPeriodSpace.Trim & "].[LOCATION]"
+                Case "ACTIVITY DURATION" : sReturn = "[" & sEntityPeriodSpace.Trim & "].[DURATION]"
 
                 Case Else
 
