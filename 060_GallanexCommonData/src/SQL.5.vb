@@ -280,7 +280,7 @@ Partial Public Class SQL
                     returnstring = String.Concat("[", TableAlias.Trim, "].[ORGANIZER]")
 
                 Case "ACTIVITY DURATION"
-                    returnstring = String.Concat("[", TableAlias.Trim, "].[LOCATION]")
+                    returnstring = String.Concat("[", TableAlias.Trim, "].[DURATION]")
 
 
                 Case Else
