@@ -262,16 +262,16 @@ Partial Public Class SQL
 
                                 ElseIf cField.TableName.StartsWith("CUST_ContactsTable2") Then
                                     If cFields = String.Empty Then
-                                        cFields = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                        cFields = " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
                                     End If
-                                    cFields += IIf(cFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
+                                    cFields += IIf(cFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
 
 
                                 ElseIf cField.TableName.StartsWith("CUST_ContactsTable3") Then
                                     If cFields = String.Empty Then
-                                        cFields = " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                        cFields = " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
                                     End If
-                                    cFields += IIf(cFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
+                                    cFields += IIf(cFields = String.Empty, "", ",") & " VRP_CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
 
 
                                 Else
@@ -288,16 +288,16 @@ Partial Public Class SQL
 
                                 ElseIf cField.TableName.StartsWith("CUST_ContactsTable2") Then
                                     If cFields = String.Empty Then
-                                        cFields = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                        cFields = " CONTACTS_TABLE_2.[CONTACTS TABLE 2 ContactID] AS [CONTACT1 ContactID]"
                                     End If
-                                    cFields += IIf(cFields = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 2 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
+                                    cFields += IIf(cFields = String.Empty, "", ",") & " CONTACTS_TABLE_2.[CONTACTS TABLE 2 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
 
 
                                 ElseIf cField.TableName.StartsWith("CUST_ContactsTable3") Then
                                     If cFields = String.Empty Then
-                                        cFields = " CONTACTS_TABLE_1.[CONTACTS TABLE 1 ContactID] AS [CONTACT1 ContactID]"
+                                        cFields = " CONTACTS_TABLE_3.[CONTACTS TABLE 3 ContactID] AS [CONTACT1 ContactID]"
                                     End If
-                                    cFields += IIf(cFields = String.Empty, "", ",") & " CONTACTS_TABLE_1.[CONTACTS TABLE 3 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
+                                    cFields += IIf(cFields = String.Empty, "", ",") & " CONTACTS_TABLE_3.[CONTACTS TABLE 3 " & cField.DisplayName & "] AS [CONTACT " & cField.DisplayName & "]"
 
 
                                 Else
@@ -370,7 +370,7 @@ Partial Public Class SQL
             If Not ParentEntityName Is Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ParentEntityName] = '" & ParentEntityName.Replace("'", "''") & "'"
             If Not ChildEntityID = Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ChildEntityID] = '" & ChildEntityID.ToString & "'"
             If Not ChildEntityName Is Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
-            SQLwhere = "WHERE  " & SQLwhere
+            If SQLwhere.Length > 0 Then SQLwhere = "WHERE  " & SQLwhere
 
             Dim cSQLDataSet As New DataSet
             cSQLDataSet = SQL.getSQLDataSet(HostFramework, EntityDataMode, SQLselect & " " & SQLfrom & " " & SQLwhere & " " & sOrder)
@@ -432,7 +432,7 @@ Partial Public Class SQL
             If Not ParentEntityName Is Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ParentEntityName] = '" & ParentEntityName.Replace("'", "''") & "'"
             If Not ChildEntityID = Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ChildEntityID] = '" & ChildEntityID.ToString & "'"
             If Not ChildEntityName Is Nothing Then SQLwhere += IIf(SQLwhere.Length = 0, "", " AND ") & cViewName & ".[ChildEntityName] = '" & ChildEntityName.Replace("'", "''") & "'"
-            SQLwhere = "WHERE  " & SQLwhere
+            If SQLwhere.Length > 0 Then SQLwhere = "WHERE  " & SQLwhere
 
             Dim cSQLDataSet As New DataSet
             cSQLDataSet = SQL.getSQLDataSet(HostFramework, EntityDataMode, SQLselect & " " & SQLfrom & " " & SQLwhere & " " & sOrder)
