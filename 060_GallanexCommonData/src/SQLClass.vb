@@ -39,7 +39,7 @@ Partial Public Class [SQL]
                 ' Reads ordinal 1, the second column, so the query must return at least two
                 ' columns. Each value is followed by a newline, so the text ends with a line break
                 ' when any row returns, and is empty when no rows return.
-                resultstring = resultstring + dr.GetValue(1) + Environment.NewLine
+                resultstring = resultstring & dr.GetValue(1) & Environment.NewLine
             End While
 
         Catch ex As Exception
