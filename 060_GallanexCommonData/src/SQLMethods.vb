@@ -25,7 +25,6 @@ Partial Public Class SQL
 		ByVal SelectString As String, ByVal FromString As String, ByVal WhereString As String, _
 		ByVal OrderString As String, ByVal MaxCount As Integer) As ArrayList
 
-		Dim OldSQLCommand As String = SelectString & " " & FromString & " " & WhereString & " " & OrderString
 		If Not SelectString.ToUpper.StartsWith("SELECT ") Then SelectString = "SELECT " & SelectString
 		If Not FromString.ToUpper.StartsWith("FROM ") Then FromString = "FROM " & FromString
 		If WhereString <> String.Empty Then
@@ -35,7 +34,7 @@ Partial Public Class SQL
 			If Not OrderString.ToUpper.StartsWith("ORDER BY ") And Not OrderString.ToUpper.StartsWith("GROUP BY ") Then OrderString = "ORDER BY " & OrderString
 		End If
 
-		Return getSQLGuids(HostFramework, EntityDataMode, OldSQLCommand, MaxCount)
+		Return getSQLGuids(HostFramework, EntityDataMode, SelectString & " " & FromString & " " & WhereString & " " & OrderString, MaxCount)
 
 	End Function
 #Region " "
@@ -271,6 +270,7 @@ Partial Public Class SQL
                If Not Guid = Nothing Then
 				_whereString += IIf(_whereString = String.Empty, " ", IIf(_whereString = "WHERE " & " ", "", " AND ")) & " (" & ViewName & ".[" & ViewName & "ID" & "] = '" & Guid.ToString & "')"
 			End If
+			If _whereString = "WHERE " & " " Then _whereString = String.Empty
 			Return getSQLDataSet(HostFramework, EntityDataMode, SelectString & " " & FromString & " " & _whereString & " " & OrderByString)
 
            Catch Ex As Exception
