@@ -211,7 +211,7 @@ Public Class Script
     ByVal providerName As String,
     Optional ByVal defaults As OAuthConnectionSettings = Nothing) As OAuthConnectionSettings
 
-        Dim frm As New Form()
+        Using frm As New Form()
 
         frm.Text = "Connect " & providerName
         frm.StartPosition = FormStartPosition.CenterParent
@@ -520,6 +520,7 @@ Public Class Script
         End If
 
         Return settings
+        End Using
 
     End Function
 
@@ -1283,7 +1284,7 @@ Public Class Script
         Try
 
             If open = True Then
-                ScheduleActivity(HostApplication, type)
+                Return ScheduleActivity(HostApplication, type)
             Else
                 ' With open False the activity gets the 15 minute default and no edit form.
                 Return CreateActivity(HostApplication, type, Nothing, Date.Now, 15, open)
@@ -1353,6 +1354,7 @@ Public Class Script
             ' style of Call.
             Dim editmode As Classes.Activities.EditStyle = Classes.Activities.GetEditStyle(actRules, CActivityType.Name)
             Call Classes.Activities.NewActivity(HostApplication, HostApplication.ActFramework, GallanexEnumorators.EntityDataMode.NewEntity, CActivityType, startDate, endDate, Nothing, cContactList, regarding, Location, Priority, chosenColor, Alarmed, AlarmLeadMinutes, editmode, Nothing, Nothing, edit)
+            Return True
 
         Catch ex As Exception
             Throw ex
@@ -1399,6 +1401,7 @@ Public Class Script
             Dim actRules As GridEx.Rules = Classes.Activities.LoadActivityTypesFromXML(HostApplication.ActFramework, PreferencesImpact.xmlFileNameCalendarTypesEditForm, False)
             Dim editmode As Classes.Activities.EditStyle = Classes.Activities.GetEditStyle(actRules, CActivityType.Name)
             Call Classes.Activities.NewActivity(HostApplication, HostApplication.ActFramework, GallanexEnumorators.EntityDataMode.NewEntity, CActivityType, startDate, endDate, Nothing, cContactList, regarding, location, priority, chosenColor, alarmed, alarmLeadMinutes, editmode, Nothing, Nothing, edit)
+            Return True
 
         Catch ex As Exception
             Throw ex
@@ -1803,7 +1806,7 @@ Public Class Script
                     Return True
                 End If
             Else
-                Return False
+                Return True
             End If
             Return True
 
@@ -1840,7 +1843,7 @@ Public Class Script
                     Return True
                 End If
             Else
-                Return False
+                Return True
             End If
 
             Return True
@@ -1934,6 +1937,7 @@ Public Class Script
                     cOpportunity.Update()
                     HostApplication.ApplicationState.CurrentOpportunity = cOpportunity
                     HostApplication.RefreshView(HostApplication.CurrentViewName)
+                    Return True
                 End If
             End If
 
@@ -1969,6 +1973,7 @@ Public Class Script
                             cOpportunity.UpdateCompanies(New Guid() {item.ID}, Nothing)
                         Next
                     End If
+                    Return True
                 End If
             End If
 
@@ -2227,19 +2232,19 @@ Public Class Script
     ''' directly, without the form.
     ''' </summary>
     Public Shared Function EditCustom(ByVal HostApplication As ActApplication, ByVal tableName As String) As Boolean
-        AddCustom(HostApplication, tableName, True, "")
+        Return AddCustom(HostApplication, tableName, True, "")
     End Function
     Public Shared Function EditCustom(ByVal HostApplication As ActApplication, ByVal tableName As String, ByVal defaultValues As String) As Boolean
-        AddCustom(HostApplication, tableName, True, defaultValues)
+        Return AddCustom(HostApplication, tableName, True, defaultValues)
     End Function
     Public Overloads Shared Function CreateCustom(ByVal HostApplication As ActApplication, ByVal tableName As String) As Boolean
-        AddCustom(HostApplication, tableName, False, "")
+        Return AddCustom(HostApplication, tableName, False, "")
     End Function
     Public Overloads Shared Function CreateCustom(ByVal HostApplication As ActApplication, ByVal tableName As String, ByVal defaultValues As String) As Boolean
-        AddCustom(HostApplication, tableName, False, defaultValues)
+        Return AddCustom(HostApplication, tableName, False, defaultValues)
     End Function
     Public Overloads Shared Function AddCustom(ByVal HostApplication As ActApplication, ByVal tableName As String, ByVal edit As Boolean) As Boolean
-        AddCustom(HostApplication, tableName, edit, "")
+        Return AddCustom(HostApplication, tableName, edit, "")
     End Function
 
     ''' <summary>
@@ -2395,7 +2400,7 @@ Public Class Script
                         Case "ATTACHED"
                             lContacts = lOpportunities(0).GetContacts(Nothing)
                         Case Else
-                            PreferencesImpact.SetValue("AttachCompanyOnNew", "None")
+                            PreferencesImpact.SetValue("AttachOpportunityContacts", "None")
                     End Select
                     If Not HostApplication.ApplicationState.CurrentOpportunity Is Nothing Then
                         customList = cm.GetCustomSubEntities(HostApplication.ApplicationState.CurrentOpportunity, Nothing, Nothing)
@@ -2453,7 +2458,7 @@ Public Class Script
                                         Try
                                             ' IsNumeric accepts "1.5", but Convert.ToInt32 of that
                                             ' string throws, so the field is left as is. The money
-                                            ' case below converts the same way.
+                                            ' case below converts to Decimal instead.
                                             If IsNumeric(value) Then fieldDesc.SetValue(subItemEdit, Convert.ToInt32(value))
                                         Catch ex As Exception
                                         End Try
@@ -2479,7 +2484,7 @@ Public Class Script
                                         End Try
                                     Case 7 'MoneyField
                                         Try
-                                            If IsNumeric(value) Then fieldDesc.SetValue(subItemEdit, Convert.ToInt32(value))
+                                            If IsNumeric(value) Then fieldDesc.SetValue(subItemEdit, Convert.ToDecimal(value))
                                         Catch ex As Exception
                                         End Try
                                     Case 0 'BooleanField
