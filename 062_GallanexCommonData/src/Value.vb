@@ -12,7 +12,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).DayOfWeek
+            Return CDate(dt1).DayOfWeek
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -21,7 +21,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).Day
+            Return CDate(dt1).Day
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -30,7 +30,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).DayOfYear
+            Return CDate(dt1).DayOfYear
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -40,7 +40,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).Day
+            Return CDate(dt1).Day
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -49,7 +49,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).Month
+            Return CDate(dt1).Month
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -58,7 +58,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).Hour
+            Return CDate(dt1).Hour
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -67,7 +67,7 @@ Public Class Value
         Try
             If Not IsDate(dt1) Or Not IsDate(dt1) Then Return 0
 
-            Return DirectCast(dt1, DateTime).Year
+            Return CDate(dt1).Year
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -83,7 +83,7 @@ Public Class Value
             If Not IsDate(dt1) Or Not IsDate(dt2) Then Return 0
             ' The FirstDayOfWeek and FirstWeekOfYear arguments only affect week-based intervals,
             ' so they change nothing for the intervals used in this class.
-            Return CInt(DateDiff(DateInterval.Day, DirectCast(dt1, DateTime), DirectCast(dt2, DateTime), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            Return CInt(DateDiff(DateInterval.Day, CDate(dt1), CDate(dt2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -91,7 +91,7 @@ Public Class Value
     Public Shared Function DateDiffHour(dt1 As Object, dt2 As Object) As Integer
         Try
             If Not IsDate(dt1) Or Not IsDate(dt2) Then Return 0
-            Return CInt(DateDiff(DateInterval.Hour, DirectCast(dt1, DateTime), DirectCast(dt2, DateTime), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            Return CInt(DateDiff(DateInterval.Hour, CDate(dt1), CDate(dt2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -101,7 +101,7 @@ Public Class Value
             If Not IsDate(dt1) Or Not IsDate(dt2) Then Return 0
             ' CInt throws OverflowException once the span passes Int32.MaxValue minutes, which is
             ' roughly 4,083 years. DateTime allows spans of up to 9,999 years.
-            Return CInt(DateDiff(DateInterval.Minute, DirectCast(dt1, DateTime), DirectCast(dt2, DateTime), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            Return CInt(DateDiff(DateInterval.Minute, CDate(dt1), CDate(dt2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -111,7 +111,7 @@ Public Class Value
             If Not IsDate(dt1) Or Not IsDate(dt2) Then Return 0
             ' Month and year differences count calendar boundaries, not elapsed time. Dec 31 to
             ' Jan 1 gives 1 month here, and 1 year in DateDiffYear.
-            Return CInt(DateDiff(DateInterval.Month, DirectCast(dt1, DateTime), DirectCast(dt2, DateTime), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            Return CInt(DateDiff(DateInterval.Month, CDate(dt1), CDate(dt2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -119,7 +119,7 @@ Public Class Value
     Public Shared Function DateDiffYear(dt1 As Object, dt2 As Object) As Integer
         Try
             If Not IsDate(dt1) Or Not IsDate(dt2) Then Return 0
-            Return CInt(DateDiff(DateInterval.Year, DirectCast(dt1, DateTime), DirectCast(dt2, DateTime), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            Return CInt(DateDiff(DateInterval.Year, CDate(dt1), CDate(dt2), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -194,7 +194,7 @@ Public Class Value
             ' Nothing. Callers can check for DateTime.MinValue.
             If Not IsDate(dt) Then Return New DateTime()
 
-            Return DirectCast(dt, DateTime).AddDays(val)
+            Return CDate(dt).AddDays(val)
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -203,7 +203,7 @@ Public Class Value
         Try
             If Not IsDate(dt) Then Return New DateTime()
 
-            Return DirectCast(dt, DateTime).AddHours(val)
+            Return CDate(dt).AddHours(val)
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -214,7 +214,7 @@ Public Class Value
 
             ' AddMonths clamps to the end of a shorter month, so 31 January plus one month becomes
             ' 28 or 29 February.
-            Return DirectCast(dt, DateTime).AddMonths(val)
+            Return CDate(dt).AddMonths(val)
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -223,7 +223,7 @@ Public Class Value
         Try
             If Not IsDate(dt) Then Return New DateTime()
 
-            Return DirectCast(dt, DateTime).AddMinutes(val)
+            Return CDate(dt).AddMinutes(val)
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -232,7 +232,7 @@ Public Class Value
         Try
             If Not IsDate(dt) Then Return New DateTime()
 
-            Return DirectCast(dt, DateTime).AddYears(val)
+            Return CDate(dt).AddYears(val)
         Catch ex As Exception
             Throw (ex)
         End Try
