@@ -267,7 +267,7 @@ Public NotInheritable Class ZapierApiRunnerClient
 	End Function
 
 	''' <summary>
-	''' Only GET and DELETE skip the body. Every other method, HEAD included, writes one.
+	''' Only GET, HEAD and DELETE skip the body. Every other method writes one.
 	''' </summary>
 	Private Shared Function ShouldSendBody(method As String) As Boolean
 		If String.Equals(method, "GET", StringComparison.OrdinalIgnoreCase) Then
@@ -275,6 +275,10 @@ Public NotInheritable Class ZapierApiRunnerClient
 		End If
 
 		If String.Equals(method, "DELETE", StringComparison.OrdinalIgnoreCase) Then
+			Return False
+		End If
+
+		If String.Equals(method, "HEAD", StringComparison.OrdinalIgnoreCase) Then
 			Return False
 		End If
 
