@@ -147,9 +147,10 @@ Public Class frmErrorOLEDB
                 processInfo.UseShellExecute = True
 
                 myProcess = System.Diagnostics.Process.Start(processInfo)
-                ' The restart prompt comes after a fixed one-second pause on the UI thread, not
-                ' after actdiag exits.
-                System.Threading.Thread.Sleep(1000)
+                ' The restart prompt comes after actdiag exits; the UI thread waits for it.
+                If myProcess IsNot Nothing Then
+                    myProcess.WaitForExit()
+                End If
                 If MessageBox.Show("Rebuild complete. Act! needs to be restarted after running script." & vbCr & vbCr & _
                                        "Restart now?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
                                        MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
