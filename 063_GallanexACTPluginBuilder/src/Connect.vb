@@ -59,9 +59,10 @@ Public Class Connect
         Dim myStoredControl As CommandBarButton = Nothing
 
 
-        ' Commands and the menu popup are only built in the UI setup pass. In every other connect
-        ' mode this method just stores the DTE and add-in references.
-        If connectMode = ext_ConnectMode.ext_cm_UISetup Then
+        ' Commands are built in the UI setup pass and, where missing, on every startup; the temporary
+        ' menu popup on every startup only, as Visual Studio unloads the add-in after the UI setup
+        ' pass. In every other connect mode this method just stores the DTE and add-in references.
+        If connectMode = ext_ConnectMode.ext_cm_UISetup OrElse connectMode = ext_ConnectMode.ext_cm_Startup OrElse connectMode = ext_ConnectMode.ext_cm_AfterStartup Then
             Try
                 ' Commands.Item throws when no command has this name. The empty Catch turns that
                 ' into Nothing, so the command is only added when it does not already exist.
@@ -96,6 +97,7 @@ Public Class Connect
                     Nothing, _
                     CType(vsCommandStatus.vsCommandStatusSupported, Integer) + CType(vsCommandStatus.vsCommandStatusEnabled, Integer))
             End If
+            If connectMode = ext_ConnectMode.ext_cm_UISetup Then Exit Sub
             StandardCommandBar = DirectCast(applicationObject.CommandBars.Item("Standard"), CommandBar)
             MenuBarCommandBar = DirectCast(applicationObject.CommandBars.Item("MenuBar"), CommandBar)
             ToolsCommandBar = DirectCast(applicationObject.CommandBars.Item("Tools"), CommandBar)
@@ -134,6 +136,10 @@ Public Class Connect
     End Sub
 
     Public Sub OnDisconnection(ByVal disconnectMode As ext_DisconnectMode, ByRef custom As System.Array) Implements IDTExtensibility2.OnDisconnection
+        If myTemporaryCommandBarPopup IsNot Nothing Then
+            myTemporaryCommandBarPopup.Delete()
+            myTemporaryCommandBarPopup = Nothing
+        End If
 
     End Sub
 
@@ -227,10 +233,11 @@ Public Class Connect
 
         ' HKEY_CURRENT_USER\Software\Microsoft\VisualStudio\9.0\General
         key = Registry.CurrentUser.OpenSubKey("Software\Microsoft\VisualStudio\" & sVer)
+        If key Is Nothing Then Return String.Empty
 
         ' Reads the default projects folder under HKEY_CURRENT_USER for the mapped version. The
         ' key is closed before the path is returned.
-        Dim path As String = key.GetValue("VisualStudioProjectsLocation").ToString
+        Dim path As String = Convert.ToString(key.GetValue("VisualStudioProjectsLocation"))
         key.Close()
 
         Return path
