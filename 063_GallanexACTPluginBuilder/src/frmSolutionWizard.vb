@@ -170,7 +170,7 @@ Public Class frmSolutionWizard
 
     ''' <summary>
     ''' Returns True once the template has been added, the projects updated and a rebuild started.
-    ''' Any exception from creating the folder ends the function with its default False.
+    ''' Any exception from creating the folder is shown and ends the function with its default False.
     ''' </summary>
     Private Function CreateACTSolution() As Boolean
         Try
@@ -202,6 +202,7 @@ Public Class frmSolutionWizard
                         ActSdkZipFile = sol.GetProjectTemplate("Gallanex.Custom.SDKExampleCSACT.zip", "CSharp")
                         If Not System.IO.File.Exists(ActSdkZipFile) Then
                             MessageBox.Show("Fiel does not exists." + vbCr + vbCr + ActSdkZipFile, "gallanex", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return False
                         Else
                             sol.AddFromTemplate(ActSdkZipFile, Me.Path, SolutionFile, False)
                         End If
@@ -211,6 +212,7 @@ Public Class frmSolutionWizard
                         ActSdkZipFile = sol.GetProjectTemplate("ACTSDKExampleVB.zip", "vbproj")
                         If Not System.IO.File.Exists(ActSdkZipFile) Then
                             MessageBox.Show("Fiel does not exists." + vbCr + vbCr + ActSdkZipFile, "gallanex", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return False
                         Else
                             sol.AddFromTemplate(ActSdkZipFile, Me.Path, SolutionFile, False)
                         End If
@@ -231,7 +233,7 @@ Public Class frmSolutionWizard
 
             Return False
         Catch ex As Exception
-
+            MsgBox("ERROR: " + ex.ToString)
         End Try
     End Function
 
@@ -249,11 +251,13 @@ Public Class frmSolutionWizard
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\ACT\Install", False)
             If Not regKey Is Nothing Then
                 aStartExe = regKey.GetValue("InstallPath", String.Empty).ToString + "ACTSage.exe"
+                regKey.Close()
             End If
             If System.IO.File.Exists(aStartExe) = False Then
                 regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\ACT\Install", False)
                 If Not regKey Is Nothing Then
                     aStartExe = regKey.GetValue("InstallPath", String.Empty).ToString + "ACTSage.exe"
+                    regKey.Close()
                 End If
             End If
             If System.IO.File.Exists(aStartExe) = False Then
@@ -291,9 +295,9 @@ Public Class frmSolutionWizard
 
                 ' These use Contains, so any property whose name includes RootNamespace or
                 ' AssemblyName is also set. For example, "My ACT-Plugin 2.0" gives
-                ' "GallanexAddons.MyACTPlugin20", and the assembly name adds ".DLL".
+                ' "GallanexAddons.MyACTPlugin20" for both.
                 If objProperty.Name.ToString.ToUpper.Contains("RootNamespace".ToUpper) Then objProperty.Value = "GallanexAddons." + StripInvalidCharacters(strProduct, String.Empty).Replace(" ", "")
-                If objProperty.Name.ToString.ToUpper.Contains("AssemblyName".ToUpper) Then objProperty.Value = "GallanexAddons." + StripInvalidCharacters(strProduct, String.Empty).Replace(" ", "") + ".DLL"
+                If objProperty.Name.ToString.ToUpper.Contains("AssemblyName".ToUpper) Then objProperty.Value = "GallanexAddons." + StripInvalidCharacters(strProduct, String.Empty).Replace(" ", "")
             Next
         End If
     End Sub
