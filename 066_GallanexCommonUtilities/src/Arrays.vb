@@ -3,7 +3,7 @@ Public Class Arrays
     Public Shared Sub SortObjectCol(ByVal List As ArrayList, ByVal min As Integer, ByVal max As Integer, propName As String)
         ' Bidirectional insertion sort of List(min) to List(max), both inclusive, ascending by
         ' the named property read through late binding. Values that can't be compared throw,
-        ' and the empty catch leaves the list partly sorted.
+        ' and the error is logged with the list left partly sorted (callers bind it all the same).
         Dim PropValue As Object
         Try
             Do While min < max
@@ -56,7 +56,7 @@ Public Class Arrays
                 min = i + 1
             Loop
         Catch ex As Exception
-
+            LogError.Write(ex, "SortObjectCol: " & propName)
         End Try
     End Sub
 
