@@ -52,7 +52,7 @@ Public Class ContactParser
         Dim phoneRx As New Regex(
             "(?<!\w)(?:\+?\d{1,3}[\s\.-]?)?(?:\(?\d{3}\)?[\s\.-]?)\d{3}[\s\.-]?\d{4}(?:\s*(?:x|ext\.?)\s*\d{1,6})?(?!\w)", ops)
         Dim genericPhoneRx As New Regex(
-            "(?<!\w)(?:\+?\d[\d\(\)\s\.-]{6,}\d)(?:\s*(?:x|ext\.?)\s*\d{1,6})?(?!\w)", ops)
+            "(?<!\w)(?!\d{5}-\d{4}(?!\w))(?:\+?\d[\d\(\)\s\.-]{6,}\d)(?:\s*(?:x|ext\.?)\s*\d{1,6})?(?!\w)", ops)
 
         ' Street starts with a number (after whitespace)
         Dim streetRx As New Regex("^\s*\d+\s+\S.+$", ops)
@@ -114,6 +114,14 @@ Public Class ContactParser
             End If
 
             ' --------------------------------- STATE, ZIP, CITY fallback ----------------------
+            ' City, State Zip on one line
+            Dim csz As Match = cityStZipRx.Match(trimmed)
+            If result("City") = "" AndAlso csz.Success Then
+                result("City") = csz.Groups("city").Value.Trim()
+                If result("State") = "" Then result("State") = csz.Groups("state").Value.ToUpperInvariant()
+                If result("Zip") = "" Then result("Zip") = csz.Groups("zip").Value
+            End If
+
             ' State alone
             If result("State") = "" AndAlso Regex.IsMatch(trimmed, "^[A-Za-z]{2}$") Then
                 ' Any two-letter line is taken as the state, whatever the letters.
@@ -128,10 +136,10 @@ Public Class ContactParser
             ' City fallback - seen state & zip immediately next
             If result("City") = "" AndAlso result("State") <> "" AndAlso result("Zip") <> "" Then
                 ' Try: if prev line was City and next are State and Zip
-                Dim idxState As Integer = Array.IndexOf(lines, result("State"))
-                ' IndexOf compares whole raw lines exactly, so an upper-cased or padded state line
-                ' is not found and City stays empty.
-                Dim idxZip As Integer = Array.IndexOf(lines, result("Zip"))
+                Dim idxState As Integer = Array.FindIndex(lines, Function(l) l.Trim().Equals(result("State"), StringComparison.OrdinalIgnoreCase))
+                ' Lines are trimmed and compared ignoring case, so a lower-case or padded state
+                ' line is still found.
+                Dim idxZip As Integer = Array.FindIndex(lines, Function(l) l.Trim() = result("Zip"))
                 ' City is set only when the state line sits directly above the zip line and is not
                 ' the first line.
                 If idxState > 0 AndAlso idxZip = idxState + 1 Then
