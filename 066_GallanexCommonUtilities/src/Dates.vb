@@ -1,4 +1,5 @@
 Imports Microsoft.VisualBasic.DateAndTime
+Imports System.Globalization
 
 Public Class Dates
 
@@ -280,15 +281,15 @@ Public Class Dates
 			Dim rtnResult As DateTime = DateTime.Now
 			Dim rtnEndResult As DateTime = DateTime.Now
 			' These exact texts double as markers for an open start or end.
-			' GetDateRangeWhereString tests for them by string, so changing either value here
-			' means changing it there too.
+			' GetDateRangeWhereString tests for these dates, read with the invariant culture, so
+			' changing either value here means changing it there too.
 			Dim MinDateValue As String = "1/1/1753 12:00:00 AM"
 			Dim MaxDateValue As String = "1/1/9999 11:59:59 PM"
 
 			'If Activity table then default to between one year before and one year in future so that all tasks, recurrences, and rollovers will show up on the default view
 			If TableName.ToUpper = "ACTIVITY" Then
-				MinDateValue = DateAdd(DateInterval.Year, -1, DateAndTime.Now).ToString
-				MaxDateValue = DateAdd(DateInterval.Year, 1, DateAndTime.Now).ToString
+				MinDateValue = DateAdd(DateInterval.Year, -1, DateAndTime.Now).ToString(CultureInfo.InvariantCulture)
+				MaxDateValue = DateAdd(DateInterval.Year, 1, DateAndTime.Now).ToString(CultureInfo.InvariantCulture)
 			End If
 
 			' Matching is exact and case-sensitive against the Key values loaded above. Unknown
@@ -296,8 +297,8 @@ Public Class Dates
 			Select Case DateRangeText
 
 				Case "All Dates", ""
-					rtnResult = Date.Parse(MinDateValue)
-					rtnEndResult = Date.Parse(MaxDateValue)
+					rtnResult = Date.Parse(MinDateValue, CultureInfo.InvariantCulture)
+					rtnEndResult = Date.Parse(MaxDateValue, CultureInfo.InvariantCulture)
 
 				Case "Today"
 					rtnResult = Date.Today
@@ -314,19 +315,19 @@ Public Class Dates
 					rtnEndResult = DateAdd(DateInterval.Day, 0, Date.Today).Subtract(New System.TimeSpan(1))
 
 				Case "Past"
-					rtnResult = Date.Parse(MinDateValue)
-					rtnEndResult = DateAdd(DateInterval.Day, -1, Date.Today)
+					rtnResult = Date.Parse(MinDateValue, CultureInfo.InvariantCulture)
+					rtnEndResult = Date.Today.Subtract(New System.TimeSpan(1))
 
 				Case "Future"
 					rtnResult = DateAdd(DateInterval.Day, 1, Date.Today)
-					rtnEndResult = Date.Parse(MaxDateValue)
+					rtnEndResult = Date.Parse(MaxDateValue, CultureInfo.InvariantCulture)
 
 				Case "Today and Future"
 					rtnResult = Date.Today
-					rtnEndResult = Date.Parse(MaxDateValue)
+					rtnEndResult = Date.Parse(MaxDateValue, CultureInfo.InvariantCulture)
 
 				Case "Today and Past"
-					rtnResult = Date.Parse(MinDateValue)
+					rtnResult = Date.Parse(MinDateValue, CultureInfo.InvariantCulture)
 					rtnEndResult = DateAdd(DateInterval.Day, 1, Date.Today).Subtract(New System.TimeSpan(1))
 
 				Case "Today and Next 7 days"
@@ -390,12 +391,12 @@ Public Class Dates
 					Dim QuarterAmount As Integer = Int((DateAndTime.Now.Month - 1) / 3) + 1 - 1
 					rtnResult = DateSerial(DateAndTime.Now.Year, (3 * QuarterAmount) - 2, 1)
 					rtnEndResult = DateSerial(DateAndTime.Now.Year, (3 * QuarterAmount) + 1, 1)
-					rtnEndResult = DateAdd(DateInterval.Day, -1, rtnEndResult) 'last day of month before first day of month = last day of month
+					rtnEndResult = rtnEndResult.Subtract(New System.TimeSpan(1)) 'one tick before the first day of the next quarter
 
 				Case "Last Year"
 					rtnResult = New Date(DateAndTime.Now.Year - 1, 1, 1)
-					' The end is January 1 of this year at midnight, and BETWEEN includes it.
-					rtnEndResult = New Date(DateAndTime.Now.Year, 1, 1)
+					' The end is the last tick before January 1 of this year, since BETWEEN includes its end.
+					rtnEndResult = New Date(DateAndTime.Now.Year, 1, 1).Subtract(New System.TimeSpan(1))
 
 				Case "Current Week"
 					rtnResult = DateAdd(DateInterval.Day, -DateAndTime.Today.DayOfWeek, DateAndTime.Today)
@@ -410,14 +411,14 @@ Public Class Dates
 					rtnEndResult = DateAdd(DateInterval.Second, -1, rtnEndResult) 'last day of current month - also need to subtract a second so it does not run into another day
 
 				Case "Current Quarter"
-					' Both helpers return dates at midnight, so the end is the start of the
-					' quarter's last day.
+					' Both helpers return dates at midnight, so the end steps one day past the
+					' quarter's last day and back one tick.
 					rtnResult = FirstDayInQuarter(DateAndTime.Now.Date)
-					rtnEndResult = LastDayInQuarter(DateAndTime.Now.Date)
+					rtnEndResult = DateAdd(DateInterval.Day, 1, LastDayInQuarter(DateAndTime.Now.Date)).Subtract(New System.TimeSpan(1))
 
 				Case "Current Year"
 					rtnResult = New Date(DateAndTime.Now.Year, 1, 1)
-					rtnEndResult = New Date(DateAndTime.Now.Year + 1, 1, 1)
+					rtnEndResult = New Date(DateAndTime.Now.Year + 1, 1, 1).Subtract(New System.TimeSpan(1))
 
 				Case "Next Week"
 					rtnResult = DateAdd(DateInterval.Day, -DateAndTime.Today.DayOfWeek, DateAndTime.Today)
@@ -441,11 +442,11 @@ Public Class Dates
 					Dim QuarterAmount As Integer = Int((DateAndTime.Now.Month - 1) / 3) + 1 + 1
 					rtnResult = DateSerial(DateAndTime.Now.Year, (3 * QuarterAmount) - 2, 1)
 					rtnEndResult = DateSerial(DateAndTime.Now.Year, (3 * QuarterAmount) + 1, 1)
-					rtnEndResult = DateAdd(DateInterval.Day, -1, rtnEndResult) 'last day of month before first day of month = last day of month
+					rtnEndResult = rtnEndResult.Subtract(New System.TimeSpan(1)) 'one tick before the first day of the following quarter
 
 				Case "Next Year"
 					rtnResult = New Date(DateAndTime.Now.Year + 1, 1, 1)
-					rtnEndResult = New Date(DateAndTime.Now.Year + 2, 1, 1)
+					rtnEndResult = New Date(DateAndTime.Now.Year + 2, 1, 1).Subtract(New System.TimeSpan(1))
 
 				Case "Custom..."
 					Try
@@ -455,12 +456,12 @@ Public Class Dates
 							rtnResult = Date.Parse(CurrentDateRangeStart)
 							rtnEndResult = Date.Parse(CurrentDateRangeEnd)
 						Else
-							rtnResult = Date.Parse(MinDateValue)
-							rtnEndResult = Date.Parse(MaxDateValue)
+							rtnResult = Date.Parse(MinDateValue, CultureInfo.InvariantCulture)
+							rtnEndResult = Date.Parse(MaxDateValue, CultureInfo.InvariantCulture)
 						End If
 					Catch ex As Exception
-						rtnResult = Date.Parse(MinDateValue)
-						rtnEndResult = Date.Parse(MaxDateValue)
+						rtnResult = Date.Parse(MinDateValue, CultureInfo.InvariantCulture)
+						rtnEndResult = Date.Parse(MaxDateValue, CultureInfo.InvariantCulture)
 					End Try
 
 			End Select
@@ -503,24 +504,27 @@ Public Class Dates
 			'********************************
 			'* now figure date range and end dates based on the selection
 			'********************************
-			rtnResult = GetDateFromRangeString(TableName, DateRangeText, True, CurrentDateRangeStart, CurrentDateRangeEnd)
+			' Both ends are taken again if the day changed between them.
+			Dim dtToday As Date
+			Do
+				dtToday = Date.Today
+				rtnResult = GetDateFromRangeString(TableName, DateRangeText, True, CurrentDateRangeStart, CurrentDateRangeEnd)
 
-			rtnEndResult = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
+				rtnEndResult = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
+			Loop Until dtToday = Date.Today
 
-			' Both ends are compared as text against the fixed bounds, so this only matches when
-			' the current culture formats dates in this month/day/year, 12-hour pattern. An empty
-			' result means no date filter at all.
-			If rtnResult.ToString = "1/1/1753 12:00:00 AM" And rtnEndResult.ToString = "1/1/9999 11:59:59 PM" Then
+			' Both ends are compared against the fixed bounds read with the invariant culture. An
+			' empty result means no date filter at all.
+			If rtnResult = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) And rtnEndResult = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
 				Return String.Empty
 			End If
 
 			'start date given
-			If rtnEndResult.ToString = "1/1/9999 11:59:59 PM" Then
-				' Only the start is bounded. It is written in local time, while the BETWEEN branch
-				' converts both values to UTC.
-				Return "( " & DateRangeField & " >= '" & rtnResult.ToString & "' )"
-			ElseIf rtnResult.ToString = "1/1/1753 12:00:00 AM" Then 'end date given
-				Return "( " & DateRangeField & " <= '" & rtnEndResult.ToString & "' )"
+			If rtnEndResult = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+				' Only the start is bounded. Like the BETWEEN branch, it is written in UTC.
+				Return "( " & DateRangeField & " >= '" & rtnResult.ToUniversalTime.ToString & "' )"
+			ElseIf rtnResult = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) Then 'end date given
+				Return "( " & DateRangeField & " <= '" & rtnEndResult.ToUniversalTime.ToString & "' )"
 			Else
 				' BETWEEN includes both ends, which is why the ranges above end one tick or one
 				' second before the next period starts. Default ToString prints whole seconds, so

@@ -3,6 +3,7 @@ Imports System.Xml.Xsl
 Imports System.Xml.XPath
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
+Imports System.Globalization
 
 ''' <summary>
 ''' Turns named date ranges into start and end dates and into filter text built from them.
@@ -22,8 +23,8 @@ Public Class Dates
             'use min/max possible dates here
             Dim sysMinDate As String = Nothing
             Dim sysMaxDate As String = Nothing
-            ' GetDateRangeWhereString detects an open bound by comparing DateTime.ToString output
-            ' with these same texts, so both places must change together.
+            ' GetDateRangeWhereString detects an open bound by comparing with these same dates,
+            ' read with the invariant culture, so both places must change together.
             sysMinDate = "1/1/1753 12:00:00 AM"
             sysMaxDate = "1/1/9999 11:59:59 PM"
 
@@ -31,15 +32,15 @@ Public Class Dates
                 Case "ACTIVITY"
                     ' For ACTIVITY the open bounds become one year either side of now, so "All
                     ' Dates" yields a BETWEEN filter instead of an empty one.
-                    sysMinDate = (Now().AddYears(-1)).ToString()
-                    sysMaxDate = (Now().AddYears(1)).ToString()
+                    sysMinDate = (Now().AddYears(-1)).ToString(CultureInfo.InvariantCulture)
+                    sysMaxDate = (Now().AddYears(1)).ToString(CultureInfo.InvariantCulture)
             End Select
 
             Select Case DateRangeText
 
                 Case "All Dates", ""
-                    StartDate = Date.Parse(sysMinDate)
-                    EndDate = Date.Parse(sysMaxDate)
+                    StartDate = Date.Parse(sysMinDate, CultureInfo.InvariantCulture)
+                    EndDate = Date.Parse(sysMaxDate, CultureInfo.InvariantCulture)
 
                 Case "Today"
                     StartDate = Date.Today
@@ -56,19 +57,19 @@ Public Class Dates
                     EndDate = (Date.Today.Subtract(New TimeSpan(1)))
 
                 Case "Past"
-                    StartDate = Date.Parse(sysMinDate)
-                    EndDate = Date.Today
+                    StartDate = Date.Parse(sysMinDate, CultureInfo.InvariantCulture)
+                    EndDate = (Date.Today.Subtract(New TimeSpan(1)))
 
                 Case "Future"
                     StartDate = (Date.Today.AddDays(1))
-                    EndDate = Date.Parse(sysMaxDate)
+                    EndDate = Date.Parse(sysMaxDate, CultureInfo.InvariantCulture)
 
                 Case "Today and Future"
                     StartDate = Date.Today
-                    EndDate = Date.Parse(sysMaxDate)
+                    EndDate = Date.Parse(sysMaxDate, CultureInfo.InvariantCulture)
 
                 Case "Today and Past"
-                    StartDate = Date.Parse(sysMinDate)
+                    StartDate = Date.Parse(sysMinDate, CultureInfo.InvariantCulture)
                     EndDate = (Date.Today.AddDays(1).Subtract(New TimeSpan(1)))
 
                 Case "Today and Next 7 days"
@@ -112,16 +113,16 @@ Public Class Dates
                 Case "Last Quarter"
                     Dim q As Integer
                     ' q is the current quarter minus one, 0 to 3. In May q is 1, giving 1 Jan to
-                    ' 31 Mar 00:00. In February q is 0, giving 1 Oct to 31 Dec of the previous
-                    ' year.
+                    ' the last tick of 31 Mar. In February q is 0, giving 1 Oct to 31 Dec of the
+                    ' previous year.
                     q = ((Now.Month - 1) \ 3 + 1) - 1
                     StartDate = New DateTime(Now.Year, 3 * q + 1, 1).AddMonths(-3)
-                    EndDate = (New DateTime(Now.Year, 3 * q + 1, 1)).AddDays(-1)
+                    EndDate = (New DateTime(Now.Year, 3 * q + 1, 1)).Subtract(New TimeSpan(1))
 
                 Case "Last Year"
                     StartDate = (New DateTime(Now.Year - 1, 1, 1))
-                    ' Ends at midnight on 1 Jan of the current year.
-                    EndDate = (New DateTime(Now.Year, 1, 1))
+                    ' Ends one tick before midnight on 1 Jan of the current year.
+                    EndDate = (New DateTime(Now.Year, 1, 1)).Subtract(New TimeSpan(1))
 
                 Case "Current Week"
                     StartDate = (Today.AddDays(0 - Today.DayOfWeek))
@@ -136,10 +137,10 @@ Public Class Dates
                     ' In August q is 3, giving a start month of 7 and a range of 1 Jul to 30 Sep.
                     q = (Date.Now.Month - 1) \ 3 + 1
                     StartDate = New DateTime(Date.Now.Year, 3 * q - 2, 1)
-                    EndDate = (New DateTime(Date.Now.Year, 3 * q - 2, 1)).AddMonths(3).AddDays(-1)
+                    EndDate = (New DateTime(Date.Now.Year, 3 * q - 2, 1)).AddMonths(3).Subtract(New TimeSpan(1))
                 Case "Current Year"
                     StartDate = (New DateTime(Date.Now.Year, 1, 1))
-                    EndDate = (New DateTime(Date.Now.Year + 1, 1, 1))
+                    EndDate = (New DateTime(Date.Now.Year + 1, 1, 1)).Subtract(New TimeSpan(1))
 
                 Case "Next Week"
                     StartDate = ((Today.AddDays(0 - Today.DayOfWeek)).AddDays(7))
@@ -155,11 +156,11 @@ Public Class Dates
                     ' next 1 Jan to 31 Mar.
                     q = ((Now.Month - 1) \ 3 + 1) + 1
                     StartDate = New DateTime(Now.Year, 1, 1).AddMonths(3 * q - 3)
-                    EndDate = (New DateTime(Now.Year, 1, 1)).AddMonths(3 * q).AddDays(-1)
+                    EndDate = (New DateTime(Now.Year, 1, 1)).AddMonths(3 * q).Subtract(New TimeSpan(1))
 
                 Case "Next Year"
                     StartDate = (New DateTime(Date.Now.Year + 1, 1, 1))
-                    EndDate = New DateTime(Date.Now.Year + 2, 1, 1)
+                    EndDate = New DateTime(Date.Now.Year + 2, 1, 1).Subtract(New TimeSpan(1))
 
                 Case "Custom..."
                     Try
@@ -173,13 +174,13 @@ Public Class Dates
 
                         Else
 
-                            StartDate = Date.Parse(sysMinDate)
-                            EndDate = Date.Parse(sysMaxDate)
+                            StartDate = Date.Parse(sysMinDate, CultureInfo.InvariantCulture)
+                            EndDate = Date.Parse(sysMaxDate, CultureInfo.InvariantCulture)
 
                         End If
                     Catch ex As Exception
-                        StartDate = Date.Parse(sysMinDate)
-                        EndDate = Date.Parse(sysMaxDate)
+                        StartDate = Date.Parse(sysMinDate, CultureInfo.InvariantCulture)
+                        EndDate = Date.Parse(sysMaxDate, CultureInfo.InvariantCulture)
                     End Try
 
 
@@ -203,23 +204,28 @@ Public Class Dates
         Try
             Dim StartDate As DateTime = Date.Now
             Dim EndDate As DateTime = Date.Now
-            StartDate = GetDateFromRangeString(TableName, DateRangeText, True, CurrentDateRangeStart, CurrentDateRangeEnd)
-            EndDate = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
+            ' Both ends are taken again if the day changed between them.
+            Dim dtToday As Date
+            Do
+                dtToday = Date.Today
+                StartDate = GetDateFromRangeString(TableName, DateRangeText, True, CurrentDateRangeStart, CurrentDateRangeEnd)
+                EndDate = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
+            Loop Until dtToday = Date.Today
 
             ' Both bounds open means no filter, which returns an empty string.
-            If StartDate.ToString = "1/1/1753 12:00:00 AM" And EndDate.ToString = "1/1/9999 11:59:59 PM" Then
+            If StartDate = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) And EndDate = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
                 Return String.Empty
             Else
 
-                If EndDate.ToString = "1/1/9999 11:59:59 PM" Then
-                    Return "( " & DateRangeField & " >= '" & StartDate.ToString & "' )"
+                If EndDate = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+                    Return "( " & DateRangeField & " >= '" & StartDate.ToUniversalTime.ToString & "' )"
                 End If
 
-                If StartDate.ToString = "1/1/1753 12:00:00 AM" Then
-                    Return "( " & DateRangeField & " <= '" & EndDate.ToString & "' )"
+                If StartDate = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) Then
+                    Return "( " & DateRangeField & " <= '" & EndDate.ToUniversalTime.ToString & "' )"
                 End If
 
-                ' Only this two-sided form converts its bounds to UTC before formatting.
+                ' Like the one-sided forms, this converts its bounds to UTC before formatting.
                 Return "( " & DateRangeField & " BETWEEN '" & StartDate.ToUniversalTime.ToString & "' AND '" & EndDate.ToUniversalTime.ToString & "' )"
 
             End If
