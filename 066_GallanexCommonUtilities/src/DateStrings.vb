@@ -101,7 +101,7 @@ Public Class DateStrings
                         strAge = "+" & Convert.ToString(wyAge) & "y "
                     Case AgeInterval.Year + AgeInterval.Month
                         wyAge = Math.Floor(wdAge / 365.25)
-                        wmAge = Math.Round(wdAge / 30) - (Math.Floor(wdAge / 365.25) * 12)
+                        wmAge = Math.Floor(wdAge / 30) - (Math.Floor(wdAge / 365.25) * 12)
                         strAge = "+" & Convert.ToString(wyAge) & "y " & Convert.ToInt32(wmAge).ToString() & "m "
                     Case DateStrings.AgeInterval.Year + DateStrings.AgeInterval.Day + DateStrings.AgeInterval.Month
                         wyAge = Math.Floor(wdAge / 365.25)
