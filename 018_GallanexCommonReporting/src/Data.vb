@@ -793,7 +793,7 @@ Public Class Data
                             FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & TableName & """." & colname
 
                         ElseIf col("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                            FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", ") & " CAST(""" & TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
+                            FieldString = FieldString & IIf(FieldString = String.Empty, " ", ", ") & " CAST(""" & TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
                         Else
                             FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & TableName & """." & colname
                         End If
@@ -868,7 +868,7 @@ Public Class Data
                             FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & colname
                         Else
                             If col("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                                FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", ") & " CAST(""" & Tableinfo.TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
+                                FieldString = FieldString & IIf(FieldString = String.Empty, " ", ", ") & " CAST(""" & Tableinfo.TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
                             Else
                                 FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & colname
                             End If
@@ -976,7 +976,7 @@ Public Class Data
                             FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & colname
                         Else
                             If col("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                                FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", ") & " CAST(""" & Tableinfo.TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
+                                FieldString = FieldString & IIf(FieldString = String.Empty, " ", ", ") & " CAST(""" & Tableinfo.TableName & """." & colname & "  as uniqueidentifier) as ParentEntityID "
                             Else
                                 FieldString = FieldString & IIf(FieldString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & colname
                             End If

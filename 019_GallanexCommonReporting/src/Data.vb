@@ -637,7 +637,7 @@ Public Class Data
                         ElseIf dr.Item("FUNCTIONCOLUMN").ToString.ToUpper = "EDIT_DATE" Then
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & TableName & """." & strFieldName
                         ElseIf dr.Item("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                            SelectString += IIf(SelectString = String.Empty, " """, ", ") & " CAST(""" & TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
+                            SelectString += IIf(SelectString = String.Empty, " ", ", ") & " CAST(""" & TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
                         Else
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & TableName & """." & strFieldName
                         End If
@@ -715,7 +715,7 @@ Public Class Data
                         ElseIf Tableinfo.TableNameParent = String.Empty Or isParentACTEntity(Tableinfo.TableNameParent) Then
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & strFieldName
                         ElseIf dr.Item("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                            SelectString += IIf(SelectString = String.Empty, " """, ", ") & " CAST(""" & Tableinfo.TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
+                            SelectString += IIf(SelectString = String.Empty, " ", ", ") & " CAST(""" & Tableinfo.TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
                         Else
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & strFieldName
                         End If
@@ -832,7 +832,7 @@ Public Class Data
                         ElseIf Tableinfo.TableNameParent = String.Empty Or isParentACTEntity(Tableinfo.TableNameParent) Then
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & strFieldName
                         ElseIf dr.Item("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                            SelectString += IIf(SelectString = String.Empty, " """, ", ") & " CAST(""" & Tableinfo.TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
+                            SelectString += IIf(SelectString = String.Empty, " ", ", ") & " CAST(""" & Tableinfo.TableName & """." & strFieldName & "  as uniqueidentifier) as ParentEntityID "
                         Else
                             SelectString += IIf(SelectString = String.Empty, " """, ", """) & Tableinfo.TableName & """." & strFieldName
                         End If

@@ -73,6 +73,7 @@ Public Class Data
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal sSelectCommand As String, ByVal TableName As String) As DataTable
         Dim oConnection As OleDbConnection = Nothing
         Dim oCommand As OleDbCommand = Nothing
+        Dim dataReader As OleDbDataReader = Nothing
 
         Try
             oConnection = New OleDbConnection
@@ -85,7 +86,7 @@ Public Class Data
             oCommand.Connection = oConnection
             oCommand.CommandText = sSelectCommand
             ' Fill in the property and field information
-            Dim dataReader As OleDbDataReader = _
+            dataReader = _
              oCommand.ExecuteReader(CommandBehavior.SchemaOnly)
             Dim schemaTable As DataTable = dataReader.GetSchemaTable()
 
@@ -128,6 +129,9 @@ Public Class Data
             Return columns
         Catch ex As Exception
             Throw ex
+        Finally
+            If dataReader IsNot Nothing Then dataReader.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
         End Try
     End Function
 
@@ -214,9 +218,9 @@ Public Class Data
                             Return DT_MyRecord.Rows(0)("ADDRESS_1").ToString & " " & DT_MyRecord.Rows(0)("ADDRESS_2").ToString
                         End If
                         If FieldName = "CityStateandZip" Then
-                            If Not DT_MyRecord.Rows(0)("ZIP_CODE") Is Nothing Then
+                            If Not DT_MyRecord.Columns.Item("ZIP_CODE") Is Nothing Then
                                 Return DT_MyRecord.Rows(0)("CITY").ToString & ", " & DT_MyRecord.Rows(0)("State").ToString & " " & DT_MyRecord.Rows(0)("ZIP_CODE").ToString
-                            ElseIf Not DT_MyRecord.Rows(0)("POSTAL_CODE") Is Nothing Then
+                            ElseIf Not DT_MyRecord.Columns.Item("POSTAL_CODE") Is Nothing Then
                                 Return DT_MyRecord.Rows(0)("CITY").ToString & ", " & DT_MyRecord.Rows(0)("State").ToString & " " & DT_MyRecord.Rows(0)("POSTAL_CODE").ToString
                             End If
                         End If
@@ -458,7 +462,7 @@ Public Class Data
                     ElseIf drDataFields.Item("FUNCTIONCOLUMN").ToString.ToUpper = "EDIT_DATE" Then
                         strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", """) & TableName & """." & currentFieldname
                     ElseIf drDataFields.Item("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                        strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", ") & " CAST(""" & TableName & """." & currentFieldname & "  as uniqueidentifier) as ParentEntityID "
+                        strSelectFields &= IIf(strSelectFields = String.Empty, " ", ", ") & " CAST(""" & TableName & """." & currentFieldname & "  as uniqueidentifier) as ParentEntityID "
                     Else
                         strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", """) & TableName & """." & currentFieldname
                     End If
@@ -512,7 +516,7 @@ Public Class Data
                     ElseIf Tableinfo.TableNameParent = String.Empty Or Data.isParentACTEntity(Tableinfo.TableNameParent) Then
                         strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", """) & Tableinfo.TableName & """." & currentFieldname
                     ElseIf drDataFields.Item("FUNCTIONCOLUMN").ToString.ToUpper = "ParentEntityID".ToUpper Then
-                        strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", ") & " CAST(""" & Tableinfo.TableName & """." & currentFieldname & "  as uniqueidentifier) as ParentEntityID "
+                        strSelectFields &= IIf(strSelectFields = String.Empty, " ", ", ") & " CAST(""" & Tableinfo.TableName & """." & currentFieldname & "  as uniqueidentifier) as ParentEntityID "
                     Else
                         strSelectFields &= IIf(strSelectFields = String.Empty, " """, ", """) & Tableinfo.TableName & """." & currentFieldname
 
