@@ -75,7 +75,7 @@ Public Shared Function CalculateAge(ByVal DateToCalculate As Date, ByVal AgeInte
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year
                         AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Month
-                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Round(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m "
+                        AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Floor(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Month Or Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
                         AgeLng = "+" & Convert.ToString(Math.Floor(CDay / 365.25)) & "y " & (Convert.ToInt32(Math.Floor(CDay / 30) - Math.Floor(CDay / 365.25) * 12)).ToString + "m " & (CDay - CInt(Math.Floor(CDay / 30)) * 30).ToString + "d"
                     Case Else

@@ -69,7 +69,7 @@ Public Class DateStrings
                         ' 365.25 averages in leap years. 800 days gives 2y.
                         Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year + Gallanex.Common.Utilities.DateStrings.AgeInterval.Month
-                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Round(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m "
+                        Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Floor(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m "
                     Case Gallanex.Common.Utilities.DateStrings.AgeInterval.Year + Gallanex.Common.Utilities.DateStrings.AgeInterval.Month + Gallanex.Common.Utilities.DateStrings.AgeInterval.Day
                         Result = "+" + Convert.ToString(Math.Floor(daysAgo / 365.25)) + "y " + CType(Math.Floor(daysAgo / 30) - Math.Floor(daysAgo / 365.25) * 12, Integer).ToString + "m " + (daysAgo - CInt(Math.Floor(daysAgo / 30)) * 30).ToString + "d"
                     Case Else
