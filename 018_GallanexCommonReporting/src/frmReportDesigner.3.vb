@@ -183,7 +183,7 @@ End Sub"
                                 ' case. If the field's path does not start with the band's
                                 ' DataMember, the binding takes the band's member as its view. The
                                 ' column lookup below still uses the field's own table.
-                                If strfull.ToString.ToUpper.StartsWith(bandDataMember.ToUpper) = False Then
+                                If strfull.ToString.ToUpper.StartsWith(bandDataMember.ToUpper & ".") = False Then
                                     strViewName = bandDataMember
                                 End If
                             End If

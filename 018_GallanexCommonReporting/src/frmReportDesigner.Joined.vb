@@ -115,11 +115,11 @@ Partial Public Class frmReportDesigner
             dtACT_COLUMNS = Data.GetDataTable(Me.Report.CurrentConnectionString, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS", "ACT_COLUMNS")
             Me.Report.DataSource = Data.GetDataSet(Me.Report.CurrentConnectionString, Me.Report.CurrentDatabase, Me.Report.ReportDataSet, Me.Report.QueryString, Me.Report.QueryTableName, True, True)
         Catch ex As OleDbException
-            With New frmErrorACTOLEDB(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS", CurrentDatabase)
-                If .ShowDialog(Me.FindForm) = System.Windows.Forms.DialogResult.Yes Then
+            Using frmError As New frmErrorACTOLEDB(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS", CurrentDatabase)
+                If frmError.ShowDialog(Me.FindForm) = System.Windows.Forms.DialogResult.Yes Then
                     Email.SendEmailviaOutLookSQL(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS")
                 End If
-            End With
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "FrmDesignerRibbon:OpenReport")
         End Try

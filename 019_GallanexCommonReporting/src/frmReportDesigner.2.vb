@@ -160,16 +160,16 @@ Partial Public Class frmReportDesigner
                 Me.QueryBuilder1.SQL = Report.QueryString
             End If
         Catch sqlEx As OleDbException
-            With New frmErrorACTOLEDB(sqlEx, _
+            Using frmError As New frmErrorACTOLEDB(sqlEx, _
                                   "SELECT  ACT_COLUMNS.*" _
                                    & " FROM  ACT_COLUMNS", CurrentDatabase)
 
-                If .ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then
+                If frmError.ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then
                     Email.SendEmailviaOutLookSQL(sqlEx, _
                                   "SELECT  ACT_COLUMNS.*" _
                                    & " FROM  ACT_COLUMNS")
                 End If
-            End With
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "FrmDesignerRibbon:OpenReport")
         End Try

@@ -187,11 +187,11 @@ Partial Public Class frmReportDesigner
             dtACT_COLUMNS = Data.GetDataTable(Me.Report.CurrentConnectionString, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS", "ACT_COLUMNS")
             Me.Report.DataSource = Data.GetDataSet(Me.Report.CurrentConnectionString, Me.Report.CurrentDatabase, Me.Report.ReportDataSet, Me.Report.QueryString, Me.Report.QueryTableName, True)
         Catch ex As System.Data.OleDb.OleDbException
-            Dim frmError As frmErrorACTOLEDB
-            frmError = New frmErrorACTOLEDB(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS")
-            If frmError.ShowDialog(Me.FindForm()) = System.Windows.Forms.DialogResult.Yes Then
-                Email.SendEmailviaOutLookSQL(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS")
-            End If
+            Using frmError As New frmErrorACTOLEDB(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS")
+                If frmError.ShowDialog(Me.FindForm()) = System.Windows.Forms.DialogResult.Yes Then
+                    Email.SendEmailviaOutLookSQL(ex, "SELECT  ACT_COLUMNS.* FROM  ACT_COLUMNS")
+                End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "FrmDesignerRibbon:OpenReport")
         End Try
@@ -293,7 +293,7 @@ Partial Public Class frmReportDesigner
                                 ' The comparison ignores case. If the field belongs to another
                                 ' member, it is rebound under the detail band's data member and
                                 ' keeps its field name.
-                                If Not dataMember.ToString().ToUpper().StartsWith(detailDataMember.ToUpper()) Then
+                                If Not dataMember.ToString().ToUpper().StartsWith(detailDataMember.ToUpper() & ".") Then
                                     tableName = detailDataMember
                                 End If
                             End If
