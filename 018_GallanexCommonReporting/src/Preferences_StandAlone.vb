@@ -318,8 +318,8 @@ Public Class Preferences_StandAlone
             Return Value
         Catch ex As Exception 'Saving in the same time
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
-            ' On any failure, waits one second and tries the write once more. Nothing is returned
-            ' either way, and the in-memory change is kept.
+            ' On any failure, waits one second and tries the write once more. The value is returned
+            ' when the retry stored it, else Nothing; the in-memory change is kept.
             System.Threading.Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
@@ -327,6 +327,7 @@ Public Class Preferences_StandAlone
                 Global.Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
                 Return Nothing
             End Try
+            If GetValue(AttributeName) = Value Then Return Value
             Return Nothing
 
         End Try

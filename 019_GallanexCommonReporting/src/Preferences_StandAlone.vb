@@ -356,7 +356,7 @@ Public Class Preferences_StandAlone
         Catch ex As Exception
             Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' A failed write blocks the calling thread for 5 seconds and retries once. Nothing
-            ' is returned even when the retry succeeds.
+            ' is returned unless the retry stored the value.
             Threading.Thread.Sleep(5000)
             Try
                 Me.oDataSetConfig.WriteXml(AppConfigFilename)
@@ -364,6 +364,7 @@ Public Class Preferences_StandAlone
                 Utilities.LogError.Write(ex2, "PreferencesDataSet:SetValue")
                 Return Nothing
             End Try
+            If GetValue(AttributeName) = Value Then Return Value
             Return Nothing
         End Try
 

@@ -294,6 +294,7 @@ Public Class Preferences_StandAlone
                 LogError.Write(ex2, "PreferencesDataSet:SetValue")
                 Return Nothing
             End Try
+            If GetValue(AttributeName) = Value Then Return Value
             Return Nothing
         End Try
     End Function
