@@ -117,8 +117,10 @@ Partial Public Class frmRun
             ' The text after the last "WHERE " is cut off so the filter control can build the
             ' condition again. The match is case-sensitive, so a lowercase "where" is left in
             ' place. An earlier "WHERE ", for example in a subquery, also survives the cut.
+            Dim filterWasCut As Boolean = False
             If Me.Report.QueryString.LastIndexOf("WHERE ") > -1 Then
                 Me.Report.QueryString = Me.Report.QueryString.Substring(0, Me.Report.QueryString.LastIndexOf("WHERE "))
+                filterWasCut = True
             End If
 
             Dim usrDatatables As New CustomControls.usrListDataTables(Me.CurrentConnectionString, Nothing, Me, Me.Report)
@@ -126,9 +128,9 @@ Partial Public Class frmRun
 
             usrDatatables.BringToFront()
 
-            ' After the cut, this test only passes when no "WHERE " remains anywhere in the query.
-            ' A query with an earlier "WHERE " skips the filter refresh here and in PrintReport.
-            If Me.Report.QueryString.LastIndexOf("WHERE ") <= -1 Then
+            ' This test passes after a cut, or when no "WHERE " remains anywhere in the query.
+            ' In PrintReport, a query with an earlier "WHERE " still skips the filter refresh.
+            If filterWasCut OrElse Me.Report.QueryString.LastIndexOf("WHERE ") <= -1 Then
                 For Each ctr As Control In Me.uiPanelFilterContainer.Controls
                     If TypeOf ctr Is CustomControls.usrListDataTables Then
                         If CType(ctr, CustomControls.usrListDataTables).Report.ReportPath = Me.Report.ReportPath Then
