@@ -61,8 +61,9 @@ Public Class frmSQLString
         Catch ex As OleDb.OleDbException
             ' This Catch must stay above the general one, since the first matching clause wins and
             ' would swallow database errors.
-            Dim eErrorBox_ACTOLEDB As New frmErrorACTOLEDB(ex, RichTextBox1.Text, CurrentDatabase)
-            If eErrorBox_ACTOLEDB.ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then Email.SendEmailviaOutLookSQL(ex, RichTextBox1.Text)
+            Using eErrorBox_ACTOLEDB As New frmErrorACTOLEDB(ex, RichTextBox1.Text, CurrentDatabase)
+                If eErrorBox_ACTOLEDB.ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then Email.SendEmailviaOutLookSQL(ex, RichTextBox1.Text)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -36,10 +36,11 @@ Public Class frmSQLString
             End If
             Return True
         Catch ex As OleDbException
-            Dim uiErrorACTOLEDB As New Global.Gallanex.Common.Utilities.frmErrorACTOLEDB(ex, RichTextBox1.Text)
-            If uiErrorACTOLEDB.ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then
-                Email.SendEmailviaOutLookSQL(ex, RichTextBox1.Text)
-            End If
+            Using uiErrorACTOLEDB As New Global.Gallanex.Common.Utilities.frmErrorACTOLEDB(ex, RichTextBox1.Text)
+                If uiErrorACTOLEDB.ShowDialog(Me.FindForm) = Windows.Forms.DialogResult.Yes Then
+                    Email.SendEmailviaOutLookSQL(ex, RichTextBox1.Text)
+                End If
+            End Using
             Return False
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
