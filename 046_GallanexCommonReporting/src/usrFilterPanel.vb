@@ -489,7 +489,7 @@ Public Class usrFilterPanel
                     If Not FilterCondition.Value1 Is Nothing Then
                         Value1 = FilterCondition.Value1.ToString
                         Value1 = Value1.Replace("'", "''")
-                        If IsDate(Value1) Then
+                        If IsDate(Value1) AndAlso FilterCondition.Field.DataTypeCode <> TypeCode.String Then
                             Dim date1 = Convert.ToDateTime(Value1)
                             Value1 = date1.ToLongDateString
                         End If
@@ -501,7 +501,7 @@ Public Class usrFilterPanel
                     If Not FilterCondition.Value2 Is Nothing Then
                         Value2 = FilterCondition.Value2.ToString
                         Value2 = Value2.Replace("'", "''")
-                        If IsDate(Value2) Then
+                        If IsDate(Value2) AndAlso FilterCondition.Field.DataTypeCode <> TypeCode.String Then
                             Dim date2 = Convert.ToDateTime(Value2)
                             Value2 = date2.ToLongDateString
                         End If
