@@ -58,7 +58,7 @@ Partial Public Class Report
                     GroupHeader.Name = "groupheader_" + ColumnGrouped.Replace(" ", "_")
                     ' One group header band is added per listed column, in list order, each
                     ' grouping on a single field.
-                    Report.Bands.Add(GroupHeader)
+                    CType(Band, DetailReportBand).Bands.Add(GroupHeader)
                     Dim GroupField As New GroupField(ColumnGrouped)
                     GroupHeader.GroupFields.Add(GroupField)
 
@@ -126,7 +126,7 @@ Partial Public Class Report
                     Dim GroupHeader As New GroupHeaderBand
                     GroupHeader.HeightF = 20
                     GroupHeader.Name = "groupheader_" + ColumnGrouped.Replace(" ", "_")
-                    Report.Bands.Add(GroupHeader)
+                    CType(Band, DetailReportBand).Bands.Add(GroupHeader)
                     Dim GroupField As New GroupField(ColumnGrouped)
                     GroupHeader.GroupFields.Add(GroupField)
 

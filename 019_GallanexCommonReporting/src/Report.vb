@@ -1710,7 +1710,7 @@ Public Class Report
             End If
 
             If Not ColumnsSorted Is String.Empty Then
-                ' Sort fields go to Band's own detail band; group headers go to the report's top-level bands.
+                ' Sort fields go to Band's own detail band; group headers go to Band itself.
                 Dim mydetail As DevExpress.XtraReports.UI.DetailBand = DirectCast(CType(Band, DevExpress.XtraReports.UI.DetailReportBand).Bands(0), DevExpress.XtraReports.UI.DetailBand)
 
 
@@ -1729,7 +1729,7 @@ Public Class Report
                     groupheader.HeightF = 20
                     groupheader.Name = "groupheader_" & s.Replace(" ", "_")
 
-                    Report.Bands.Add(groupheader)
+                    CType(Band, DevExpress.XtraReports.UI.DetailReportBand).Bands.Add(groupheader)
                     Dim GroupField1 As DevExpress.XtraReports.UI.GroupField = New DevExpress.XtraReports.UI.GroupField(s)
                     groupheader.GroupFields.Add(GroupField1)
 

@@ -15,11 +15,12 @@ Public Class Report
     Public Shared Sub RunReport(ByVal CurrentConnectionString As String, ByVal CurrentDatabase As String, ByVal ReportNameandPath As String, ByVal CurrentUserSecurityRole As Data.SecurityRoles, ByVal ProductMode As Utilities.GallanexEnumorators.ProductMode, ByVal OwnerForm As Windows.Forms.Form)
         Try
             If File.Exists(ReportNameandPath) Then
-                Dim FormRun As New frmRun(CurrentConnectionString, CurrentDatabase, ReportNameandPath, CurrentUserSecurityRole, ProductMode)
-                If FormRun.CanRun Then
+                Using FormRun As New frmRun(CurrentConnectionString, CurrentDatabase, ReportNameandPath, CurrentUserSecurityRole, ProductMode)
+                    If FormRun.CanRun Then
 
-                    FormRun.ShowDialog()
-                End If
+                        FormRun.ShowDialog()
+                    End If
+                End Using
             Else
                 Throw New System.Exception("File does not exists: " + ReportNameandPath)
             End If
@@ -380,7 +381,7 @@ Public Class Report
 
                     grGroupHeader.HeightF = 20
                     grGroupHeader.Name = "groupheader_" & Column.Replace(" ", "_")
-                    Report.Bands.Add(grGroupHeader)
+                    CType(Band, DevExpress.XtraReports.UI.DetailReportBand).Bands.Add(grGroupHeader)
 
 
                     grField = New GroupField(Column)
