@@ -53,10 +53,8 @@ Public Class CustomSubEntity
                                 colName = "EDITUSERNAME"
                         End Select
 
-                        Dim displayName As String = dr("DISPLAYNAME")
-                        Dim preTextLabel As String = dr("DISPLAYNAME")
-                        ' A DBNull DISPLAYNAME makes the String conversion throw, so every row
-                        ' with a physical column needs it filled.
+                        Dim displayName As String = dr("DISPLAYNAME").ToString
+                        Dim preTextLabel As String = dr("DISPLAYNAME").ToString
                         Dim functionColumn As String = Nothing
                         If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then functionColumn = dr("FUNCTIONCOLUMN")
 

@@ -53,8 +53,8 @@ Public Class CustomSubEntity
                             sPhysicalColumn = "EDITUSERNAME"
                     End Select
 
-                    DisplayName = CStr(dr("DISPLAYNAME"))
-                    FieldName = CStr(dr("DISPLAYNAME"))
+                    DisplayName = dr("DISPLAYNAME").ToString
+                    FieldName = dr("DISPLAYNAME").ToString
                     If Not IsDBNull(dr("FUNCTIONCOLUMN")) Then FunctionName = CStr(dr("FUNCTIONCOLUMN"))
                     If lShowColumnNames Then
                         custMergeFields.Add(New Objects.ObjectMergeField(sPhysicalColumn, DisplayName & " [" & EntityName & "." & sPhysicalColumn & "]", sPhysicalColumn, FieldName, FunctionName, EntityName))
