@@ -94,8 +94,9 @@ Public Class frmExport
             End If
 
         Catch ex As Exception
-            ' Failures are only logged and the dialog stays open.
+            ' Failures are logged and shown, and the dialog stays open.
             LogError.Write(ex, "Export:btnOK_Click")
+            MessageBox.Show("Error exporting reports: " & ex.Message, "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

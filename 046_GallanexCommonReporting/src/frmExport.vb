@@ -94,6 +94,8 @@ Public Class frmExport
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "Export:btnOK_Click")
+            MessageBox.Show("Error exporting reports: " & ex.Message, "Impact Report Designer", _
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
