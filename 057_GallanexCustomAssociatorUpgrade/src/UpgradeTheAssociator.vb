@@ -54,10 +54,11 @@ Public Class UpgradeTheAssociator
 
     Public Sub OpenAbout()
         Try
-            Dim oForm As New frmAbout(HostApplication, HostFramework)
-            ' Modal and owned by the host window, so the host stays blocked until the dialog
-            ' closes.
-            oForm.ShowDialog(HostApplication)
+            Using oForm As New frmAbout(HostApplication, HostFramework)
+                ' Modal and owned by the host window, so the host stays blocked until the dialog
+                ' closes.
+                oForm.ShowDialog(HostApplication)
+            End Using
         Catch Ex As Exception
             MessageBox.Show(Ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
