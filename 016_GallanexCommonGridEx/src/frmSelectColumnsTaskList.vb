@@ -906,6 +906,7 @@ Public Class frmSelectColumnsTaskList
             Dim AppForm As New frmAppearancev5
             AppForm.Grid = Me.GridEx
             AppForm.ShowDialog()
+            AppForm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "UsrGridEx:mnuActions_Appearances_click")
         End Try

@@ -918,6 +918,7 @@ Public Class frmSelectColumnsTaskList
             frm = New frmAppearancev5
             frm.Grid = Me.GridEx
             frm.ShowDialog()
+            frm.Dispose()
         Catch exp As Exception
             LogError.Write(exp, "UsrGridEx:mnuActions_Appearances_click")
         End Try

@@ -956,6 +956,7 @@ Public Class frmSelectColumnsTaskList
             Dim AppearanceFrm As frmAppearancev5 = New frmAppearancev5()
             AppearanceFrm.Grid = Me.GridEx
             AppearanceFrm.ShowDialog()
+            AppearanceFrm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "UsrGridEx:mnuActions_Appearances_click")
         End Try
