@@ -115,7 +115,7 @@ Partial Public Class GridExFunctions
 			' unset.
 			If RuleType = 0 Then
 				If cRow("TargetColumn") IsNot DBNull.Value Then
-					If Not (cRow("TargetColumn") = "All Columns") Then tmpFormatConditions.TargetColumn = m_grid.RootTable.Columns(cRow("TargetColumn"))
+					If Not (cRow("TargetColumn") = "All Columns") AndAlso m_grid.RootTable IsNot Nothing Then tmpFormatConditions.TargetColumn = m_grid.RootTable.Columns(cRow("TargetColumn"))
 				End If
 			Else
 

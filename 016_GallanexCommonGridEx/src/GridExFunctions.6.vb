@@ -150,7 +150,7 @@ Partial Public Class GridExFunctions
                 If cRow.Item("TargetColumn") IsNot DBNull.Value Then
                     ' The literal "All Columns" leaves TargetColumn unset. Any other name must
                     ' exist in the root table.
-                    If Not cRow.Item("TargetColumn") = "All Columns" Then
+                    If Not cRow.Item("TargetColumn") = "All Columns" AndAlso m_grid.RootTable IsNot Nothing Then
                         fc1.TargetColumn = m_grid.RootTable.Columns.Item(cRow.Item("TargetColumn"))
                     End If
                 End If

@@ -187,7 +187,7 @@ Partial Public Class GridExFunctions
                 If Not cRow("TargetColumn") Is System.DBNull.Value Then
                     ' "All Columns" is a fixed label, not a column key. It leaves TargetColumn
                     ' unset.
-                    If Not cRow("TargetColumn") = "All Columns" Then
+                    If Not cRow("TargetColumn") = "All Columns" AndAlso Not m_grid.RootTable Is Nothing Then
                         BaseCon.TargetColumn = m_grid.RootTable.Columns.Item(cRow("TargetColumn"))
                     End If
                 End If

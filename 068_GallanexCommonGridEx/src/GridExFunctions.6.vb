@@ -112,7 +112,7 @@ Partial Public Class GridExFunctions
             If RuleType = 0 Then
                 If cRow("TargetColumn") IsNot DBNull.Value Then
                     ' "All Columns" leaves TargetColumn unset.
-                    If Not (cRow("TargetColumn") = "All Columns") Then
+                    If Not (cRow("TargetColumn") = "All Columns") AndAlso m_grid.RootTable IsNot Nothing Then
                         fmtCondition.TargetColumn = m_grid.RootTable.Columns(cRow("TargetColumn"))
                     End If
                 End If

@@ -179,7 +179,7 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
                 If Not cRow("TargetColumn") Is DBNull.Value Then
                     ' "All Columns" is a sentinel, and for it TargetColumn stays unset. Any
                     ' other name must exist in the root table.
-                    If Not cRow("TargetColumn") = "All Columns" Then
+                    If Not cRow("TargetColumn") = "All Columns" AndAlso Not m_grid.RootTable Is Nothing Then
                         q.TargetColumn = m_grid.RootTable.Columns.Item(cRow("TargetColumn"))
                     End If
                 End If

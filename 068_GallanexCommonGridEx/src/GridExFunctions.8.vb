@@ -16,8 +16,8 @@ Partial Public Class GridExFunctions
             Dim oForm As New frmPrintPreview
             oForm.GridEXPrintDocument1.GridEX = mGrid
             oForm.GridEXPrintDocument1.DocumentName = sDocumentName
-            ' Page settings are stored per grid name. Show is modeless and returns at once, so the
-            ' save below runs while the preview is still open.
+            ' Page settings are stored per grid name. The form's Show(owner) shows the preview
+            ' modally, so the save below runs once it has closed, with the user's changes.
             oForm.LoadPageSettings(oPrefClass, mGrid.Name, oForm)
             oForm.printDocument = oForm.GridEXPrintDocument1
             oForm.HeaderImage = HeaderImage
