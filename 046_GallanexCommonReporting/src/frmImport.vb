@@ -188,12 +188,15 @@ Public Class frmImport
                         GridExReports.Row = 0
                     End If
                 End Try
-                oProgress.Close()
             Catch ex As Exception
                 LogError.Write(ex, "RefreshReportsGrid:PopulateDataSet")
             End Try
         Catch ex As Exception
             LogError.Write(ex, "RefreshReportsGrid")
+        Finally
+            If oProgress IsNot Nothing Then
+                oProgress.Close()
+            End If
         End Try
     End Sub
     Private Sub chkByCategory_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkByCategory.CheckedChanged
