@@ -43,6 +43,7 @@ Partial Public Class GridExFunctions
         frm.Visible = True
         frm.Show()
         frm.Refresh()
+        Try
         Dim Row As GridEXRow
         Dim ColCount As Long
         Dim xCell As New ExcelCell
@@ -184,7 +185,9 @@ Partial Public Class GridExFunctions
                 End If
             End If
         Next
+        Finally
         frm.Close()
+        End Try
     End Sub
 
 #End Region

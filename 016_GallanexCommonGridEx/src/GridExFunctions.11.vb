@@ -27,6 +27,7 @@ Partial Public Class GridExFunctions
             .Show()
             .Refresh()
         End With
+        Try
 
         cSet = New GridEXColumnSet
         Dim tRow As GridEXRow, r As Integer, ColCount As Long
@@ -74,8 +75,8 @@ Partial Public Class GridExFunctions
                                 ' covers in cSet. Only its first position writes it, and
                                 ' NextCol(ColSpan) has already moved past the rest of its row.
                                 If gx = 0 OrElse gColumn IsNot cSet(r, gx - 1) Then
-                                    ' A position covered from the row above still moves the cursor
-                                    ' by one cell, so later columns stay aligned under their
+                                    ' A position covered from the row above moves the cursor past
+                                    ' its ColSpan cells, so later columns stay aligned under their
                                     ' headers.
                                     If r = 0 OrElse gColumn IsNot cSet(r - 1, gx) Then
                                         If xFirst Then
@@ -93,7 +94,7 @@ Partial Public Class GridExFunctions
                                         End If
                                         xFirst = False
                                     Else
-                                        xcell.NextCol(1)
+                                        xcell.NextCol(gColumn.ColSpan)
                                     End If
                                 End If
                             Next
@@ -134,7 +135,7 @@ Partial Public Class GridExFunctions
                         Case RowType.Record
                             ' cSet still holds the last column set assigned above. Only its Table
                             ' is read here.
-                            For r = 0 To cSet.Table.ColumnSetRowCount - 1
+                            For r = 0 To tRow.Table.ColumnSetRowCount - 1
                                 ' Every record line starts with one indent cell per group, to line
                                 ' up with the headers.
                                 For Each grp In tRow.Table.Groups
@@ -154,7 +155,7 @@ Partial Public Class GridExFunctions
                                                         GetRecordStyle(cell, xRange)
                                                         xcell.NextCol(gColumn.ColSpan)
                                                     Else
-                                                        xcell.NextCol(1)
+                                                        xcell.NextCol(gColumn.ColSpan)
                                                     End If
                                                 End If
                                             Next
@@ -175,7 +176,7 @@ Partial Public Class GridExFunctions
                                 xcell.CrLf()
                             End If
                         Case RowType.GroupFooter
-                            For r = 0 To cSet.Table.ColumnSetRowCount - 1
+                            For r = 0 To tRow.Table.ColumnSetRowCount - 1
                                 For Each grp In tRow.Table.Groups
                                     ' Indent cells up to and including this footer's own group use
                                     ' group style. Their bottom edge stays only on the footer's
@@ -206,7 +207,7 @@ Partial Public Class GridExFunctions
                                                         GetGroupTotalStyle(cell, xRange, False, gColumn.ColumnSetRow + gColumn.RowSpan < gColumn.Table.ColumnSetRowCount)
                                                         xcell.NextCol(gColumn.ColSpan)
                                                     Else
-                                                        xcell.NextCol(1)
+                                                        xcell.NextCol(gColumn.ColSpan)
                                                     End If
                                                 End If
                                             Next
@@ -216,7 +217,7 @@ Partial Public Class GridExFunctions
                                 xcell.CrLf()
                             Next
                         Case RowType.TotalRow
-                            For r = 0 To cSet.Table.ColumnSetRowCount - 1
+                            For r = 0 To tRow.Table.ColumnSetRowCount - 1
                                 ' Total rows have no indent prefix. Instead the first cell is
                                 ' widened over the indent columns.
                                 xFirst = True
@@ -240,7 +241,7 @@ Partial Public Class GridExFunctions
                                                         End If
                                                         xFirst = False
                                                     Else
-                                                        xcell.NextCol(1)
+                                                        xcell.NextCol(gColumn.ColSpan)
                                                     End If
                                                 End If
                                             Next
@@ -253,7 +254,9 @@ Partial Public Class GridExFunctions
                 End If
             End If
         Next
+        Finally
         pbar.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Writes a column-set caption into a merged range, using header styles and the set's header

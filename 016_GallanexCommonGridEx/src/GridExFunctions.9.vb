@@ -80,7 +80,8 @@ Partial Public Class GridExFunctions
                 ' failure, becomes the return value.
                 OutputFile = GridExFunctions.ExportToExcelGridEXExporter(Grid, Nothing)
             Catch ex As Exception
-                MessageBox.Show(ioEx.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                OutputFile = String.Empty
             End Try
 
         Catch generalException As Exception

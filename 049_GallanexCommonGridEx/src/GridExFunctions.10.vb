@@ -123,8 +123,9 @@ Partial Public Class GridExFunctions
 
             Catch exi As Exception
 
-                MessageBox.Show(ex.Message, _
+                MessageBox.Show(exi.Message, _
                     "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                OutputFile = String.Empty
 
             End Try
 
@@ -169,6 +170,7 @@ Partial Public Class GridExFunctions
 
         Dim row As GridEXRow
         Dim columnCount As Int64
+        Try
         ' Each block is styled at .Cell and then followed by NextCol with its width, or by
         ' CrLf at the end of a worksheet row.
         With New ExcelCell
@@ -375,7 +377,9 @@ Partial Public Class GridExFunctions
                 End If
             Next r
         End With
+        Finally
         frm.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -406,6 +410,7 @@ Partial Public Class GridExFunctions
         d = New GridEXColumnSet
         Dim row As GridEXRow
         Dim columnCount As Int64
+        Try
         With New ExcelCell
             columnCount = 0
             For Each d In tbl.ColumnSets
@@ -457,7 +462,7 @@ Partial Public Class GridExFunctions
                                     ' both its left and upper neighbour. A cell repeating its
                                     ' left neighbour adds no step, because the earlier
                                     ' NextCol(cm.ColSpan) already moved past it. A cell
-                                    ' repeating the one above moves one column, stepping over
+                                    ' repeating the one above moves cm.ColSpan columns, stepping over
                                     ' the block merged down from the set row above.
                                     If cn = 0 OrElse cm IsNot d(rn, cn - 1) Then
                                         If rn = 0 OrElse cm IsNot d(rn - 1, cn) Then
@@ -485,7 +490,7 @@ Partial Public Class GridExFunctions
                                             End If
                                             s = False
                                         Else
-                                            .NextCol(1)
+                                            .NextCol(cm.ColSpan)
                                         End If
                                     End If
                                 Next cn
@@ -533,7 +538,7 @@ Partial Public Class GridExFunctions
 
                             Case RowType.Record
                                 ' handle column sets...
-                                For rn = 0 To d.Table.ColumnSetRowCount - 1
+                                For rn = 0 To row.Table.ColumnSetRowCount - 1
                                     For Each ct In row.Table.Groups
                                         Dim c_range As Microsoft.Office.Interop.Excel.Range = xWorksheet.Range(.Cell)
                                         GetGroupStyle(ct, "", c_range, True, False)
@@ -551,7 +556,7 @@ Partial Public Class GridExFunctions
                                                     ' The same top-left rule as the header grid: each
                                                     ' column's cell is styled once over its ColSpan by
                                                     ' RowSpan block, and cells covered by a block from
-                                                    ' the set row above are stepped over one at a time.
+                                                    ' the set row above are stepped over a whole block at a time.
                                                     If cn = 0 OrElse cm IsNot d(rn, cn - 1) Then
                                                         If rn = 0 OrElse cm IsNot d(rn - 1, cn) Then
                                                             Dim c_range As Microsoft.Office.Interop.Excel.Range = xWorksheet.Range(.Cell, _
@@ -560,7 +565,7 @@ Partial Public Class GridExFunctions
 
                                                             .NextCol(cm.ColSpan)
                                                         Else
-                                                            .NextCol(1)
+                                                            .NextCol(cm.ColSpan)
                                                         End If
                                                     End If
                                                 Next
@@ -585,7 +590,7 @@ Partial Public Class GridExFunctions
                                     .CrLf()
                                 End If
                             Case RowType.GroupFooter
-                                For rn = 0 To d.Table.ColumnSetRowCount - 1
+                                For rn = 0 To row.Table.ColumnSetRowCount - 1
                                     For Each ct In row.Table.Groups
                                         If ct.Index <= row.Group.Index Then
                                             Dim c_range As Microsoft.Office.Interop.Excel.Range = xWorksheet.Range(.Cell)
@@ -622,7 +627,7 @@ Partial Public Class GridExFunctions
 
                                                             .NextCol(cm.ColSpan)
                                                         Else
-                                                            .NextCol(1)
+                                                            .NextCol(cm.ColSpan)
                                                         End If
                                                     End If
                                                 Next
@@ -635,7 +640,7 @@ Partial Public Class GridExFunctions
                                 ' No separate indent cells are written here. Instead, the
                                 ' first block of each set row is widened by the group count,
                                 ' as in the header grid.
-                                For rn = 0 To d.Table.ColumnSetRowCount - 1
+                                For rn = 0 To row.Table.ColumnSetRowCount - 1
                                     s = True
                                     For i = 0 To row.Table.ColumnSets.Count - 1
                                         d = row.Table.ColumnSets.GetColumnSetInPosition(i)
@@ -663,7 +668,7 @@ Partial Public Class GridExFunctions
                                                             End If
                                                             s = False
                                                         Else
-                                                            .NextCol(1)
+                                                            .NextCol(cm.ColSpan)
                                                         End If
                                                     End If
                                                 Next cn
@@ -679,7 +684,9 @@ Partial Public Class GridExFunctions
                 End If
             Next r
         End With
+        Finally
         frm.Close()
+        End Try
     End Sub
 
 #End Region

@@ -293,7 +293,7 @@ Partial Public Class GridExFunctions
                                     ' Only the column's top row writes the merged block,
                                     ' ColSpan columns wide and RowSpan rows tall. In a later
                                     ' row the cell is already inside that merge, so nothing is
-                                    ' written and the cursor only moves on.
+                                    ' written and the cursor moves past its ColSpan columns.
                                     If r2 = 0 OrElse col IsNot cs(r2 - 1, c2) Then
                                         If FirstIteration Then
                                             GetHeaderStyle(col, xWorksheet.Range(xcl.Cell, xcl.GetRange(col.Table.Groups.Count + col.ColSpan, col.RowSpan)), FirstIteration)
@@ -305,7 +305,7 @@ Partial Public Class GridExFunctions
                                         End If
                                         FirstIteration = False
                                     Else
-                                        xcl.NextCol()
+                                        xcl.NextCol(col.ColSpan)
                                     End If
                                 End If
                             Next
@@ -352,7 +352,7 @@ Partial Public Class GridExFunctions
                         Case RowType.Record
                             ' A record takes ColumnSetRowCount sheet lines, and each line
                             ' starts with one indent cell per group.
-                            For r2 = 0 To cs.Table.ColumnSetRowCount - 1
+                            For r2 = 0 To row.Table.ColumnSetRowCount - 1
                                 For Each grp In row.Table.Groups
                                     GetGroupStyle(grp, "", xWorksheet.Range(xcl.Cell), True, False)
                                     xcl.NextCol()
@@ -374,7 +374,7 @@ Partial Public Class GridExFunctions
                                                         GetRecordStyle(cell, xWorksheet.Range(xcl.Cell, xcl.GetRange(col.ColSpan, col.RowSpan)))
                                                         xcl.NextCol(col.ColSpan)
                                                     Else
-                                                        xcl.NextCol()
+                                                        xcl.NextCol(col.ColSpan)
                                                     End If
                                                 End If
                                             Next
@@ -398,7 +398,7 @@ Partial Public Class GridExFunctions
                             '------------------------------------------------------------------------
                         Case RowType.GroupFooter
 
-                            For r2 = 0 To cs.Table.ColumnSetRowCount - 1
+                            For r2 = 0 To row.Table.ColumnSetRowCount - 1
                                 For Each grp In row.Table.Groups
                                     If grp.Index <= row.Group.Index Then
                                         ' The flag is True for outer groups. For the footer's
@@ -430,7 +430,7 @@ Partial Public Class GridExFunctions
                                                         GetGroupTotalStyle(cell, xWorksheet.Range(xcl.Cell, xcl.GetRange(col.ColSpan, col.RowSpan)), False, col.ColumnSetRow + col.RowSpan < col.Table.ColumnSetRowCount)
                                                         xcl.NextCol(col.ColSpan)
                                                     Else
-                                                        xcl.NextCol()
+                                                        xcl.NextCol(col.ColSpan)
                                                     End If
                                                 End If
                                             Next
@@ -444,7 +444,7 @@ Partial Public Class GridExFunctions
                             ' Column Totals...
                             '------------------------------------------------------------------------
                         Case RowType.TotalRow
-                            For r2 = 0 To cs.Table.ColumnSetRowCount - 1
+                            For r2 = 0 To row.Table.ColumnSetRowCount - 1
 
                                 FirstIteration = True
                                 For i = 0 To row.Table.ColumnSets.Count - 1
@@ -467,7 +467,7 @@ Partial Public Class GridExFunctions
                                                         End If
                                                         FirstIteration = False
                                                     Else
-                                                        xcl.NextCol()
+                                                        xcl.NextCol(col.ColSpan)
                                                     End If
                                                 End If
                                             Next

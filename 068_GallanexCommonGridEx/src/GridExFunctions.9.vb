@@ -190,7 +190,8 @@ Partial Public Class GridExFunctions
                     ' becomes this call's return value.
                     OutputFile = ExportToExcelGridEXExporter(Grid, Nothing)
                 Catch ex1 As Exception
-                    MessageBox.Show(ex.Message(), "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(ex1.Message(), "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    OutputFile = String.Empty
 
                 End Try
             Catch ex As Exception
