@@ -55,7 +55,7 @@ Public Class PluginBuilderTests
         Dim solution As String = Path.Combine(folder, "myACTPlugin")
         Assert.True(File.Exists(Path.Combine(solution, "myACTPlugin.sln")))
         Dim project As XElement = XDocument.Load(Path.Combine(solution, "myACTPlugin.vbproj")).Root
-        Assert.Equal("GallanexAddons.myACTPlugin.DLL", project.Descendants("AssemblyName").Single().Value)
+        Assert.Equal("GallanexAddons.myACTPlugin", project.Descendants("AssemblyName").Single().Value)
         Assert.Equal("Gallanex Computing, Inc.", project.Descendants("Company").Single().Value)
         Assert.Equal("About myACTPlugin", project.Descendants("Description").Single().Value)
         Assert.Equal("myACTPlugin", project.Descendants("AssemblyTitle").Single().Value)
