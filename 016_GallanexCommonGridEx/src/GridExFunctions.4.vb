@@ -259,10 +259,10 @@ Partial Public Class GridExFunctions
                     Select Case rowCheck.Item("EditType").ToString
                         Case "CalendarCombo"
                             Try
-                                ' Date columns accept EMPTY with the parsed operator. Any
-                                ' other text must parse as a date, or the message below is
+                                ' Date columns accept EMPTY and NULL with the parsed operator.
+                                ' Any other text must parse as a date, or the message below is
                                 ' shown.
-                                If rowCheck.Item("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
+                                If rowCheck.Item("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") <> -1 Or rowCheck.Item("fieldvalue").ToString.ToUpper.IndexOf("NULL") <> -1 Then
                                     tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, tempOperator, rowCheck.Item("fieldvalue"))
                                 Else
                                     ' A single typed date matches that whole day. The range

@@ -246,9 +246,9 @@ Partial Public Class GridExFunctions
                         sEditType = mRow("EditType").ToString
                         If sEditType = "CalendarCombo" Then
                             Try
-                                ' The EMPTY text is passed through as it is, because it cannot be
-                                ' parsed as a date.
-                                If mRow("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
+                                ' The EMPTY and NULL texts are passed through as they are, because
+                                ' they cannot be parsed as a date.
+                                If mRow("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") <> -1 Or mRow("fieldvalue").ToString.ToUpper.IndexOf("NULL") <> -1 Then
                                     cond = New GridEXFilterCondition(col, op, mRow("fieldvalue"))
                                 Else
                                     ' A single date D stands for D 00:00 to D plus one day minus

@@ -200,7 +200,7 @@ Partial Public Class GridExFunctions
                     Select Case row.Item("EditType").ToString
                         Case "CalendarCombo"
                             Try
-                                If Not row.Item("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") = -1 Then
+                                If Not row.Item("fieldvalue").ToString.ToUpper.IndexOf("EMPTY") = -1 Or Not row.Item("fieldvalue").ToString.ToUpper.IndexOf("NULL") = -1 Then
                                     filterCondition_v2 = New GridEXFilterCondition(column, op, row.Item("fieldvalue"))
                                 Else
                                     ' A single date stands for the whole day. A date D gives D 00:00
