@@ -155,7 +155,7 @@ Partial Public Class GridExFunctions
         ' under their columns.
         tc.ColSpan = IIf(cell.Column.ColSpan = -1, 1, cell.Column.ColSpan) + IIf(FirstColumn = True, cell.Column.Table.Groups.Count, 0)
         tc.RowSpan = IIf(cell.Column.RowSpan = -1, 1, cell.Column.RowSpan)
-        tc.NoWrap = cell.Column.WordWrap
+        tc.NoWrap = Not cell.Column.WordWrap
 
         Return tc
     End Function
