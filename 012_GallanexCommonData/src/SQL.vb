@@ -172,7 +172,7 @@ Public Class SQL
                         lAddField = False
                     End If
                 End If
-                lAddField = SQL.AddFieldinSQLSelect(HostFramework, TableName, row("FUNCTIONCOLUMN").ToString)
+                lAddField = lAddField AndAlso SQL.AddFieldinSQLSelect(HostFramework, TableName, row("FUNCTIONCOLUMN").ToString)
                 If lAddField = True Then
                     Dim tempsqlfieldname As String = row("FUNCTIONCOLUMN").ToString
                     If row("FUNCTIONCOLUMN").ToString.ToUpper = TableName.ToUpper & "ID" Then
@@ -273,7 +273,7 @@ Public Class SQL
         Catch ex As Exception
             Throw ex
         Finally
-
+            If tConnection IsNot Nothing Then tConnection.Close()
         End Try
     End Function
 

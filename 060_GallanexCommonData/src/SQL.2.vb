@@ -3,6 +3,7 @@ Imports System.Data.OleDb
 Imports Gallanex.Common.Utilities
 Imports Gallanex.Common.Classes
 Imports System.Text.RegularExpressions
+Imports System.Globalization
 
 Partial Public Class SQL
   ''' <summary>
@@ -23,7 +24,7 @@ Partial Public Class SQL
       ' These two values act as open-ended bounds. They are parsed later with Date.Parse, which
       ' uses the current culture.
       Dim PastDateEnd As String = "1/1/1753 12:00:00 AM"
-      Dim FutureDateEnd As String = "12/31/9999 11:59:59 PM"
+      Dim FutureDateEnd As String = New Date(9999, 12, 31, 23, 59, 59).ToString
       ' Activity tables use a window of one year either side of now instead, so "Past" and
       ' "Future" on activities reach at most a year.
       If TableName.ToUpper = "ACTIVITY" Then
@@ -38,7 +39,7 @@ Partial Public Class SQL
         Case "Today" : DateRangeStart = System.DateTime.Today : DateRangeEnd = System.DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
         Case "Tomorrow" : DateRangeStart = System.DateTime.Today.AddDays(1) : DateRangeEnd = System.DateTime.Today.AddDays(2).Subtract(New TimeSpan(1))
         Case "Yesterday" : DateRangeStart = System.DateTime.Today.AddDays(-1) : DateRangeEnd = System.DateTime.Today.Subtract(New TimeSpan(1))
-        Case "Past" : DateRangeStart = Date.Parse(PastDateEnd) : DateRangeEnd = System.DateTime.Today.AddDays(-1)
+        Case "Past" : DateRangeStart = Date.Parse(PastDateEnd) : DateRangeEnd = System.DateTime.Today.Subtract(New TimeSpan(1))
         Case "Future" : DateRangeStart = System.DateTime.Today.AddDays(1) : DateRangeEnd = Date.Parse(FutureDateEnd)
         Case "Today and Future" : DateRangeStart = System.DateTime.Today : DateRangeEnd = Date.Parse(FutureDateEnd)
         Case "Today and Past" : DateRangeStart = Date.Parse(PastDateEnd) : DateRangeEnd = System.DateTime.Today.AddDays(1).Subtract(New TimeSpan(1))
@@ -64,22 +65,22 @@ Partial Public Class SQL
           ' runs from October 1 to December 31 of the previous year.
           Dim LastQuarter As Integer = (Now.Month - 1) \ 3
           DateRangeStart = New Date(Now.Year, 1, 1).AddMonths((3 * LastQuarter) - 3)
-          DateRangeEnd = New Date(Now.Year, 1, 1).AddMonths(3 * LastQuarter).AddDays(-1)
-        Case "Last Year" : DateRangeStart = New Date(Now.Year - 1, 1, 1) : DateRangeEnd = New Date(Now.Year, 1, 1)
+          DateRangeEnd = New Date(Now.Year, 1, 1).AddMonths(3 * LastQuarter).AddSeconds(-1)
+        Case "Last Year" : DateRangeStart = New Date(Now.Year - 1, 1, 1) : DateRangeEnd = New Date(Now.Year, 1, 1).AddSeconds(-1)
         Case "Current Week" : DateRangeStart = Today.AddDays(-Today.DayOfWeek) : DateRangeEnd = Today.AddDays(-Today.DayOfWeek).AddDays(7).AddSeconds(-1)
         Case "Current Month"
           DateRangeStart = New Date(Now.Year, Now.Month, 1) : DateRangeEnd = New Date(Now.Year, Now.Month, 1).AddMonths(1).AddSeconds(-1)
         Case "Current Quarter"
-          DateRangeStart = FirstDayInQuarter(Now.Date) : DateRangeEnd = LastDayInQuarter(Now.Date)
-        Case "Current Year" : DateRangeStart = New Date(Now.Year, 1, 1) : DateRangeEnd = New Date(Now.Year + 1, 1, 1)
+          DateRangeStart = FirstDayInQuarter(Now.Date) : DateRangeEnd = LastDayInQuarter(Now.Date).AddDays(1).AddSeconds(-1)
+        Case "Current Year" : DateRangeStart = New Date(Now.Year, 1, 1) : DateRangeEnd = New Date(Now.Year + 1, 1, 1).AddSeconds(-1)
         Case "Next Week" : DateRangeStart = Today.AddDays(-Today.DayOfWeek).AddDays(7) : DateRangeEnd = Today.AddDays(-Today.DayOfWeek).AddDays(14).AddSeconds(-1)
         Case "Next Month" : DateRangeStart = New Date(Now.Year, Now.Month, 1).AddMonths(1) : DateRangeEnd = New Date(Now.Year, Now.Month, 1).AddMonths(2).Subtract(New TimeSpan(1))
         Case "Next Quarter"
           ' In November NextQuarter is 4, so the range runs from January 1 to March 31 of the next
           ' year, because AddMonths carries into the year.
           Dim NextQuarter As Integer = (Now.Month - 1) \ 3 + 1
-          DateRangeStart = New Date(Now.Year, 1, 1).AddMonths(3 * NextQuarter) : DateRangeEnd = New Date(Now.Year, 1, 1).AddMonths((3 * NextQuarter) + 3).AddDays(-1)
-        Case "Next Year" : DateRangeStart = New Date(Now.Year + 1, 1, 1) : DateRangeEnd = New Date(Now.Year + 2, 1, 1)
+          DateRangeStart = New Date(Now.Year, 1, 1).AddMonths(3 * NextQuarter) : DateRangeEnd = New Date(Now.Year, 1, 1).AddMonths((3 * NextQuarter) + 3).AddSeconds(-1)
+        Case "Next Year" : DateRangeStart = New Date(Now.Year + 1, 1, 1) : DateRangeEnd = New Date(Now.Year + 2, 1, 1).AddSeconds(-1)
         Case "Custom..."
           Try
             ' Caller-supplied bounds are parsed in the current culture. If either is empty or
@@ -94,12 +95,12 @@ Partial Public Class SQL
           End Try
       End Select
       ' Open-ended bounds collapse to no filter or to a one-sided comparison instead of BETWEEN.
-      If DateRangeStart.ToString = "1/1/1753 12:00:00 AM" And DateRangeEnd.ToString = "1/1/9999 11:59:59 PM" Then Return String.Empty
-      If DateRangeEnd.ToString = "1/1/9999 11:59:59 PM" Then Return "( " & DateRangeField & " >= '" & DateRangeStart.ToString("yyyy/MM/dd hh:mm:ss tt") & "' )"
-      If DateRangeEnd.ToString = "1/1/1753 12:00:00 AM" Then Return "( " & DateRangeField & " <= '" & DateRangeEnd.ToString("yyyy/MM/dd hh:mm:ss tt") & "' )"
+      If DateRangeStart = New Date(1753, 1, 1) And DateRangeEnd = New Date(9999, 12, 31, 23, 59, 59) Then Return String.Empty
+      If DateRangeEnd = New Date(9999, 12, 31, 23, 59, 59) Then Return "( " & DateRangeField & " >= '" & DateRangeStart.ToString("yyyy/MM/dd hh:mm:ss tt", CultureInfo.InvariantCulture) & "' )"
+      If DateRangeStart = New Date(1753, 1, 1) Then Return "( " & DateRangeField & " <= '" & DateRangeEnd.ToString("yyyy/MM/dd hh:mm:ss tt", CultureInfo.InvariantCulture) & "' )"
       ' Dates go into quoted literals in "yyyy/MM/dd hh:mm:ss tt" form, for example '2024/03/05
       ' 11:59:59 PM'.
-      Return "( " & DateRangeField & " BETWEEN '" & DateRangeStart.ToString("yyyy/MM/dd hh:mm:ss tt") & "' AND '" & DateRangeEnd.ToString("yyyy/MM/dd hh:mm:ss tt") & "' )"
+      Return "( " & DateRangeField & " BETWEEN '" & DateRangeStart.ToString("yyyy/MM/dd hh:mm:ss tt", CultureInfo.InvariantCulture) & "' AND '" & DateRangeEnd.ToString("yyyy/MM/dd hh:mm:ss tt", CultureInfo.InvariantCulture) & "' )"
     Catch ex As Exception
       Throw ex
     End Try
@@ -150,7 +151,7 @@ Partial Public Class SQL
         If ActColRow("ACTDATATYPE").ToString.ToUpper = "KEYID" Then
           If ActColRow("DISPLAYNAME").ToString.ToUpper <> ActColRow("FUNCTIONCOLUMN").ToString.ToUpper Then AddFieldToSelect = False
         End If
-        AddFieldToSelect = AddFieldinSQLSelect(HostFramework, TableName, ActColRow("FUNCTIONCOLUMN").ToString)
+        AddFieldToSelect = AddFieldToSelect AndAlso AddFieldinSQLSelect(HostFramework, TableName, ActColRow("FUNCTIONCOLUMN").ToString)
         If AddFieldToSelect Then
           Dim FuncColumn As String = ActColRow("FUNCTIONCOLUMN").ToString
           If ActColRow("FUNCTIONCOLUMN").ToString.ToUpper = TableName.ToUpper & "ID" Then
@@ -246,6 +247,8 @@ Partial Public Class SQL
     Catch ex As Exception
       Throw ex
     Finally
+      If ProviderReader IsNot Nothing Then ProviderReader.Close()
+      If ProviderConnection IsNot Nothing Then ProviderConnection.Close()
     End Try
   End Function
 End Class
