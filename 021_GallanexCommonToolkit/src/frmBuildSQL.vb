@@ -249,7 +249,7 @@ Public Class frmBuildSQL
 
             ' Brackets become double quotes, so [Contact Name] reaches OLE DB as "Contact Name";
             ' brackets inside single-quoted string literals are kept.
-            SQLString = QuoteBracketIdentifiers(SQLString)
+            SQLString = Global.Gallanex.Common.Data.SQL.QuoteBracketIdentifiers(SQLString)
 
 
             ' The command runs on the given connection string; the adapter opens and closes
@@ -273,23 +273,6 @@ Public Class frmBuildSQL
 
         End Try
 
-    End Function
-    Private Function QuoteBracketIdentifiers(ByVal SQLString As String) As String
-        Dim sb As System.Text.StringBuilder = New System.Text.StringBuilder(SQLString.Length)
-        Dim inLiteral As Boolean = False
-        Dim inBracket As Boolean = False
-        For Each c As Char In SQLString
-            If c = "'"c AndAlso Not inBracket Then
-                inLiteral = Not inLiteral
-                sb.Append(c)
-            ElseIf (Not inLiteral) AndAlso (c = "["c OrElse c = "]"c) Then
-                inBracket = (c = "["c)
-                sb.Append(Chr(34))
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
     End Function
     Private Function GetDataSQLExternal(ByVal ConnectionString As String, ByVal SQLString As String, ByVal TableName As String) As DataTable
 
