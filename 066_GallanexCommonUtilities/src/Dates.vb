@@ -513,17 +513,19 @@ Public Class Dates
 				rtnEndResult = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
 			Loop Until dtToday = Date.Today
 
+			Dim OpenStart As Date = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture)
+			Dim OpenEnd As Date = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture)
 			' Both ends are compared against the fixed bounds read with the invariant culture. An
 			' empty result means no date filter at all.
-			If rtnResult = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) And rtnEndResult = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+			If rtnResult = OpenStart And rtnEndResult = OpenEnd Then
 				Return String.Empty
 			End If
 
 			'start date given
-			If rtnEndResult = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+			If rtnEndResult = OpenEnd Then
 				' Only the start is bounded. Like the BETWEEN branch, it is written in UTC.
 				Return "( " & DateRangeField & " >= '" & rtnResult.ToUniversalTime.ToString & "' )"
-			ElseIf rtnResult = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) Then 'end date given
+			ElseIf rtnResult = OpenStart Then 'end date given
 				Return "( " & DateRangeField & " <= '" & rtnEndResult.ToUniversalTime.ToString & "' )"
 			Else
 				' BETWEEN includes both ends, which is why the ranges above end one tick or one

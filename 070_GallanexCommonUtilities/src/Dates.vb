@@ -212,16 +212,18 @@ Public Class Dates
                 EndDate = GetDateFromRangeString(TableName, DateRangeText, False, CurrentDateRangeStart, CurrentDateRangeEnd)
             Loop Until dtToday = Date.Today
 
+            Dim OpenStart As Date = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture)
+            Dim OpenEnd As Date = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture)
             ' Both bounds open means no filter, which returns an empty string.
-            If StartDate = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) And EndDate = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+            If StartDate = OpenStart And EndDate = OpenEnd Then
                 Return String.Empty
             Else
 
-                If EndDate = Date.Parse("1/1/9999 11:59:59 PM", CultureInfo.InvariantCulture) Then
+                If EndDate = OpenEnd Then
                     Return "( " & DateRangeField & " >= '" & StartDate.ToUniversalTime.ToString & "' )"
                 End If
 
-                If StartDate = Date.Parse("1/1/1753 12:00:00 AM", CultureInfo.InvariantCulture) Then
+                If StartDate = OpenStart Then
                     Return "( " & DateRangeField & " <= '" & EndDate.ToUniversalTime.ToString & "' )"
                 End If
 
