@@ -11,6 +11,7 @@ Namespace Etier
 
                 ' Length of card number
                 Dim length As Integer = cardNumber.Length
+                If length = 0 Then Return False
 
                 ' Get digits in reverse order. Multiply value of every 
                 ' second digit by two and add numbers to array.

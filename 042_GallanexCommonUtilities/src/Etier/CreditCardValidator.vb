@@ -76,13 +76,14 @@ Public Class CreditCardValidator
     ''' <remarks></remarks>
     Public Shared Function ValidateCardNumber(ByVal cardNumber As String) As Boolean
         ' Any non-digit character or a Nothing input raises inside the Try and returns False. An
-        ' empty string runs no loops, totals 0 and returns True.
+        ' empty string returns False too.
         Try
             Dim total As Integer
             Dim checksm As Integer
             Dim arrayList As ArrayList = New ArrayList()
 
             Dim length As Integer = cardNumber.Length
+            If length = 0 Then Return False
             ' Doubles every second digit, starting with the second-to-last and moving left. The
             ' check digit itself is never doubled.
             For i As Integer = length - 2 To 0 Step -2

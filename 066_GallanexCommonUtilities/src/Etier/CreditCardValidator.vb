@@ -56,7 +56,7 @@ Public Class CreditCardValidator
         ElseIf Regex.IsMatch(cardNumber, "^(300|301|302|303|304|305|36|38)") AndAlso (Me._cardTypes And CardType.DinersClub) <> 0 Then
             ' Diners Club begins with 300-305, 36 or 38, and is 14 in length
             Return &HE = cardNumber.Length
-        ElseIf Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso (Me._cardTypes And CardType.DinersClub) <> 0 Then
+        ElseIf Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso (Me._cardTypes And CardType.enRoute) <> 0 Then
             ' Enroute begins with 2014 or 2149 and is 15 in length
             Return &HF = cardNumber.Length
         ElseIf Regex.IsMatch(cardNumber, "^(6011)") AndAlso (Me._cardTypes And CardType.Discover) <> 0 Then
@@ -87,6 +87,7 @@ Public Class CreditCardValidator
         Try
             Dim doubleddigits As ArrayList = New ArrayList
             Dim length As Integer = cardNumber.Length
+            If length = 0 Then Return False
             ' Starts one left of the check digit and doubles every second digit moving left.
             Dim evennumbers As Integer = (length - 2)
             Do While (evennumbers >= 0)
@@ -120,7 +121,7 @@ Public Class CreditCardValidator
             Loop
 
             ' Valid when the total is a multiple of 10: "18" gives 2 + 8 = 10. Spaces or dashes
-            ' make Integer.Parse throw and return False; an empty string totals 0 and passes.
+            ' make Integer.Parse throw and return False; an empty string returns False above.
             Return (((singlesum + doubledoddsum) Mod 10) = 0)
         Catch
             Return False
