@@ -2139,7 +2139,7 @@ Public Class GallanexEnumorators
             Case PluginMode.HistoryButtons
                 Return "Gallanex.Custom.HistoryButtons.v12"
             Case PluginMode.TimelineEX
-                Return "Timeline Plus for Act!"
+                Return "Gallanex.UI.TimelineEx.v12"
             Case Else
                 Return "Unknown plugin name: " & PluginMode.ToString
         End Select
