@@ -380,14 +380,14 @@ Public Class Strings
             ElseIf Asc(Mid(szInput, Count, 1)) = 45 And Count = 1 Then
                 ' found a minus sign - it is ok
                 szTemp = szTemp & Mid(szInput, Count, 1)
-            ElseIf Asc(Mid(szInput, Count, 1)) = 46 And NodeCount = 0 Then
+            ElseIf Asc(Mid(szInput, Count, 1)) = 46 And NodeCount <> -1 Then
                 ' found a decimal
                 szTemp = szTemp & Mid(szInput, Count, 1)
                 NodeCount = -1
             ElseIf Asc(Mid(szInput, Count, 1)) = 44 And NodeCount = 0 Then
                 ' found a comma
                 szTemp = szTemp & Mid(szInput, Count, 1)
-                NodeCount = -1
+                NodeCount = 1
             End If
         Next Count
 
