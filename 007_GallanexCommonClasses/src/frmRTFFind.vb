@@ -38,18 +38,17 @@ Public Class frmRTFFind
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFind.Click
-        ' Searching starts one past the selection start, because Find selects each match and the
-        ' next click must move past it.
-        Dim index As Integer = RichTextBox.SelectionStart + 1
+        ' Searching starts at the caret, or one past the selection start when text is selected,
+        ' because Find selects each match and the next click must move past it.
+        Dim index As Integer = RichTextBox.SelectionStart + If(RichTextBox.SelectionLength > 0, 1, 0)
         If index < RichTextBox.Text.Length Then
             Dim flags As RichTextBoxFinds = RichTextBoxFinds.None
             If chkMatchCase.Checked Then flags = flags Or RichTextBoxFinds.MatchCase
             If chkWholeWord.Checked Then flags = flags Or RichTextBoxFinds.WholeWord
 
             Dim result As Integer = RichTextBox.Find(txtFind.Text, index, flags)
-            ' Find returns -1 when there is no match. Because index is at least 1, a match is
-            ' always above 0.
-            If result > 0 Then
+            ' Find returns -1 when there is no match.
+            If result >= 0 Then
                 Exit Sub
             End If
         End If

@@ -38,9 +38,12 @@ Public Class frmRTFFind
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFind.Click
-        ' The search starts one past the selection, which skips the match selected by the previous
-        ' click, so repeated clicks move forward.
-        Dim cursorPostion As Integer = Me.RichTextBox.SelectionStart + 1
+        ' The search starts at the caret, or one past the start of the selection when text is
+        ' selected, which skips the match selected by the previous click, so repeated clicks move forward.
+        Dim cursorPostion As Integer = Me.RichTextBox.SelectionStart
+        If Me.RichTextBox.SelectionLength > 0 Then
+            cursorPostion += 1
+        End If
 
         ' A start at or past the end skips the search and goes straight to the end-of-search
         ' message.
@@ -59,7 +62,7 @@ Public Class frmRTFFind
             Dim result As Integer = Me.RichTextBox.Find(Me.txtFind.Text, cursorPostion, options)
 
             ' Return if match is found.
-            If result > 0 Then
+            If result >= 0 Then
                 ' Find selected the match, which moves SelectionStart so the next click continues
                 ' after it.
                 Return
