@@ -111,7 +111,7 @@ Public Class ursRTFEditor
         AddKeyWord("EXEC", Nothing)
         AddKeyWord("EXECUTE", Nothing)
         AddKeyWord("EXISTS", Nothing)
-        AddKeyWord("vEXIT", Nothing)
+        AddKeyWord("EXIT", Nothing)
         AddKeyWord("FETCH", Nothing)
         AddKeyWord("FILE", Nothing)
         AddKeyWord("FILLFACTOR", Nothing)
@@ -572,39 +572,19 @@ Public Class ursRTFEditor
 
     Private Sub HighLightText()
 
-        'get arrays
-        Dim wordCount As Integer = 0
-        Dim lineCount As Integer = 0
         Dim df As System.Windows.Forms.DataFormats.Format = DataFormats.GetFormat(DataFormats.Text)
 
         ' Pasting with the plain Text format drops any formatting on the clipboard before the
         ' words are recoloured.
         RichTextBox1.Paste(df)
+        Dim caretPos As Integer = RichTextBox1.SelectionStart
 
 
-        ' This splits the whole text, not one line, and only on spaces, so a line break does not
-        ' end a word. Colours alternate by position: "ab cd ef" gives ab blue at 0, cd black at 3
-        ' and ef blue at 6.
-        For Each aLine As String In RichTextBox1.Text.Split(New Char() {" "c})
-
-            If (wordCount Mod 2 = 0) Then
-
-
-                RichTextBox1.Select(lineCount, aLine.Length)
-
-                RichTextBox1.SelectionColor = Color.Blue
-
-
-            Else
-                RichTextBox1.Select(lineCount, aLine.Length)
-                RichTextBox1.SelectionColor = Color.Black
-            End If
-            lineCount = lineCount + (aLine.Length + 1)
-            wordCount = wordCount + 1
-        Next
-        ' The caret goes to Length - 1, held at 0 for empty text. For a 10-character text it lands
-        ' at index 9.
-        RichTextBox1.[Select](Math.Max(RichTextBox1.Text.Length - 1, 0), 0)
+        ' Every line is recoloured from the keyword table, so keywords keep their colour; with no
+        ' keywords (the note and history editors) the text keeps its colours.
+        If Words.Rows.Count > 0 Then ColorAllLines()
+        ' The caret goes back to the end of the pasted text.
+        RichTextBox1.[Select](caretPos, 0)
 
     End Sub
 

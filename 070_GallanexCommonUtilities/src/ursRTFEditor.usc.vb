@@ -664,37 +664,18 @@ Public Class ursRTFEditor
     End Sub
 
     ''' <summary>
-    ''' Pastes clipboard text without formatting, then colours every space-separated token of the
-    ''' whole text, alternating blue and black and starting with blue. For "a bb c", "a" at 0 is
-    ''' blue, "bb" at 2 is black and "c" at 5 is blue. Line breaks are not delimiters, so "x\ny" is
-    ''' one token.
+    ''' Pastes clipboard text without formatting, then recolours every line from the keyword table
+    ''' (ColorAllLines); with no keywords the text keeps its colours.
     ''' </summary>
     Private Sub HighLightText()
-        Dim nWordCounter As Integer = 0, nWordIndex As Integer = 0
         Dim df As DataFormats.Format
-        Dim strLinetxt As String()
-        Dim strWord As String
 
         df = DataFormats.GetFormat(DataFormats.Text)
 
-        ' Text format drops RTF formatting, and the colouring below overwrites any colour.
+        ' Text format drops RTF formatting.
         RichTextBox1.Paste(df)
 
-
-        strLinetxt = RichTextBox1.Text.Split(" ")
-
-
-        For Each strWord In strLinetxt
-            If (nWordCounter Mod 2) = 0 Then
-                RichTextBox1.Select(nWordIndex, strWord.Length)
-                RichTextBox1.SelectionColor = Color.Blue
-            Else
-                RichTextBox1.Select(nWordIndex, strWord.Length)
-                RichTextBox1.SelectionColor = Color.Black
-            End If
-            nWordIndex += strWord.Length + 1
-            nWordCounter = nWordCounter + 1
-        Next
+        If Words.Rows.Count > 0 Then ColorAllLines()
 
         RichTextBox1.Select(Math.Max(RichTextBox1.Text.Length - 1, 0), 0)
     End Sub
