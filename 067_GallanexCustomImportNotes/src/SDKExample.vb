@@ -73,8 +73,9 @@ Public Class SDKExample
 
     Sub OpenImportNotesWizard()
         Try
-            Dim ImportNotesForm = New frmImportNotes(HostApplication)
-            ImportNotesForm.ShowDialog()
+            Using ImportNotesForm As New frmImportNotes(HostApplication)
+                ImportNotesForm.ShowDialog()
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenImportNotesWizard")
         End Try
@@ -83,8 +84,9 @@ Public Class SDKExample
 
     Sub OpenAbout()
         Try
-            Dim AboutForm = New frmAboutBox(HostApplication, HostFramework)
-            AboutForm.ShowDialog(HostApplication)
+            Using AboutForm As New frmAboutBox(HostApplication, HostFramework)
+                AboutForm.ShowDialog(HostApplication)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
         End Try
