@@ -49,8 +49,9 @@ Public NotInheritable Class frmAboutBox
 
     Private Sub uiBtnImportWizard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnImportWizard.Click
         ' ShowDialog is modal, so the About box stays open but blocked until the wizard closes.
-        Dim frm As New frmImportNotes(Me.HostApplication)
-        frm.ShowDialog()
+        Using frm As New frmImportNotes(Me.HostApplication)
+            frm.ShowDialog()
+        End Using
     End Sub
 End Class
 
