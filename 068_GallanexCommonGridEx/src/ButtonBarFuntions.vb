@@ -21,9 +21,9 @@ Public Class ButtonBarFuntions
 
 
             ' Create truncates an existing file, so the old layout is lost from here on.
-            Dim fs As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-            mButtonBar.SaveLayoutFile(fs)
-            fs.Close()
+            Using fs As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
+                mButtonBar.SaveLayoutFile(fs)
+            End Using
         Catch ex As UnauthorizedAccessException
         Catch ex As IOException
         Catch ex As Exception
@@ -33,18 +33,18 @@ Public Class ButtonBarFuntions
                                           ByVal mButtonBar As Janus.Windows.ButtonBar.ButtonBar)
         Try
             ' Open throws when the file is missing; the catch leaves the current layout unchanged.
-            Dim fs As New FileStream(LayoutFileName, FileMode.Open)
-            mButtonBar.LoadLayoutFile(fs)
-            fs.Close()
+            Using fs As New FileStream(LayoutFileName, FileMode.Open)
+                mButtonBar.LoadLayoutFile(fs)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
     Public Shared Sub UIPanelManagerLoadLayout(ByVal LayoutFileName As String,
                                           ByVal UIPanelManager As Janus.Windows.UI.Dock.UIPanelManager)
         Try
-            Dim fs As New FileStream(LayoutFileName, FileMode.Open)
-            UIPanelManager.LoadLayoutFile(fs)
-            fs.Close()
+            Using fs As New FileStream(LayoutFileName, FileMode.Open)
+                UIPanelManager.LoadLayoutFile(fs)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -60,9 +60,9 @@ Public Class ButtonBarFuntions
                     Exit Do
                 End If
             Loop
-            Dim fs As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-            UIPanelManager.SaveLayoutFile(fs)
-            fs.Close()
+            Using fs As New FileStream(LayoutFileName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
+                UIPanelManager.SaveLayoutFile(fs)
+            End Using
         Catch ex As UnauthorizedAccessException
         Catch ex As IOException
         Catch ex As Exception
