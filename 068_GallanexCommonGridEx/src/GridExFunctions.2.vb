@@ -343,7 +343,7 @@ Partial Public Class GridExFunctions
                             Catch ex As Exception
                                 LogError.Write(ex, "Load FieldDesriptor into Tags:EntityManager")
                             End Try
-                        ElseIf mGridColumn.DataMember.ToUpper.StartsWith(EntityName & " ") Then
+                        ElseIf mGridColumn.DataMember.ToUpper.StartsWith(EntityName.ToUpper & " ") Then
                             Try
                                 mGridColumn.Tag = GetFieldDescriptorByANYString(mGridColumn.DataMember, EntityManager)
                                 If mGridColumn.Tag Is Nothing And mGridColumn.DataMember.ToUpper = EntityName.ToUpper & " " & EntityName.ToUpper & "ID" Then
