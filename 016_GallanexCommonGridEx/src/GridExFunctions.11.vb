@@ -302,7 +302,6 @@ Partial Public Class GridExFunctions
                 xRange.HorizontalAlignment = IIf(col.GridEX.RightToLeft, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignRight, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignLeft)
         End Select
         xRange.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter
-        If col.Position > 0 And col.Position < 9 Then xRange.HorizontalAlignment = col.Position
         xRange.Value() = col.Caption
         xRange.WrapText = True
         ' The width in pixels divided by 7.4 gives Excel character units. The first column adds 20

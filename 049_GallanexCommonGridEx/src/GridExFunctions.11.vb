@@ -60,7 +60,6 @@ Partial Public Class GridExFunctions
         End Select
 
         xRange.VerticalAlignment = XlVAlign.xlVAlignCenter
-        If col.Position > 0 And col.Position < 9 Then xRange.HorizontalAlignment = col.Position
         xRange.Value = col.Caption
         xRange.WrapText = True
         ' Grid pixel widths are divided by 7.4 to get Excel character units. The first column

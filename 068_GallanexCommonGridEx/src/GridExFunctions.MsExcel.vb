@@ -33,9 +33,6 @@ Partial Public Class GridExFunctions
         ' Vertical alignment is always centred, whatever the grid uses.
         xRange.VerticalAlignment = Excel.XlVAlign.xlVAlignCenter
 
-        'Field Position
-        If col.Position > 0 And col.Position < 9 Then xRange.HorizontalAlignment = col.Position
-
         'get value 
         xRange.Value = col.Caption
 
