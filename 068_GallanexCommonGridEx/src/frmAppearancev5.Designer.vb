@@ -711,6 +711,18 @@ Partial Class frmAppearancev5
         Me.BackColor = System.Drawing.Color.White
         Me.CancelButton = Me.uiBtnOK
         Me.ClientSize = New System.Drawing.Size(646, 647)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex10)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex9)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex7)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex4)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex3)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex6)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex5)
+        Me.Controls.Add(Me.pnlConditionRuleName)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex2)
+        Me.Controls.Add(Me.UsrPanelUrlGallanex1)
+        Me.Controls.Add(Me.uiBtnAdvanced)
+        Me.Controls.Add(Me.uiBtnOK)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "frmAppearancev5"
         Me.ShowInTaskbar = False
