@@ -106,6 +106,12 @@ Partial Class frmFilterManage
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.UiBtnClose
         Me.ClientSize = New System.Drawing.Size(627, 404)
+        Me.Controls.Add(Me.uiBtnClear)
+        Me.Controls.Add(Me.UiBtnSave)
+        Me.Controls.Add(Me.UiBtnSelect)
+        Me.Controls.Add(Me.UiBtnDelete)
+        Me.Controls.Add(Me.ListBoxFilters)
+        Me.Controls.Add(Me.UiBtnClose)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmFilterManage"
         Me.ShowInTaskbar = False
