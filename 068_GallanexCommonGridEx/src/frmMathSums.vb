@@ -101,6 +101,7 @@ Public Class frmMathSums
             ' The blank item lets the user clear a choice, and OK then empties the header tooltip.
             objDropDown.Add(New GridEXValueListItem("", ""))
 
+            If ParentEntityManager IsNot Nothing Then
             For Each objCustomEntityFieldDescriptor As CustomEntityFieldDescriptor In ParentEntityManager.GetCustomEntityFieldDescriptors
 
                 ' Items are keyed by alias, so fields without one cannot be offered.
@@ -110,6 +111,7 @@ Public Class frmMathSums
                     objDropDown.Add(New GridEXValueListItem(objCustomEntityFieldDescriptor.Alias, objCustomEntityFieldDescriptor.Alias))
                 End If
             Next
+            End If
 
             objDropDown.Sort()
 
