@@ -60,6 +60,7 @@ Public Class frmSelectColumns
         ' Walking by display position rather than collection index makes the visible list start in
         ' the order the user currently sees.
         For i = 0 To grid.RootTable.Columns.Count - 1
+            If ProgressForm.Visible Then ProgressForm.ProgressBar1.Value = i + 1
             col = grid.RootTable.Columns.GetColumnInPosition(i)
             If col.ShowInFieldChooser Then
                 If col.Visible Then

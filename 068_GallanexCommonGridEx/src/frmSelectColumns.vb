@@ -68,6 +68,7 @@ Partial Public Class frmSelectColumns
         End If
 
         For i = 0 To grid.RootTable.Columns.Count - 1
+            If ACTFrm.Visible Then ACTFrm.ProgressBar1.Value = i + 1
             ' Keep in order
             Dim col As Janus.Windows.GridEX.GridEXColumn = grid.RootTable.Columns.GetColumnInPosition(i)
 
