@@ -67,7 +67,7 @@ Namespace Etier
                 Return (13 = cardNumber.Length) OrElse (16 = cardNumber.Length)
             ElseIf Regex.IsMatch(cardNumber, "^(300|301|302|303|304|305|36|38)") AndAlso (_cardTypes And CardType.DinersClub) <> 0 Then
                 Return (14 = cardNumber.Length)
-            ElseIf Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso (_cardTypes And CardType.DinersClub) <> 0 Then
+            ElseIf Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso (_cardTypes And CardType.enRoute) <> 0 Then
                 Return (15 = cardNumber.Length)
             ElseIf Regex.IsMatch(cardNumber, "^(6011)") AndAlso (_cardTypes And CardType.Discover) <> 0 Then
                 Return (16 = cardNumber.Length)

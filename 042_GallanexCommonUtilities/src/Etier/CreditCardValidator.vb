@@ -29,8 +29,7 @@ Public Class CreditCardValidator
         ' from the length alone. Digits are not verified, and separators count toward the length.
         ' A Nothing number throws ArgumentNullException from Regex. The bare "3" JCB branch
         ' catches any 3-prefixed number left by earlier branches, so a 34 number is judged as JCB
-        ' at 16 digits when Amex is not accepted. The enRoute prefixes are gated by the DinersClub
-        ' flag.
+        ' at 16 digits when Amex is not accepted.
         If (Regex.IsMatch(cardNumber, "^(34|37)")) AndAlso (_cardTypes And CardType.Amex) <> 0 Then
             ' American Express cards start with 34 or 37, and have a total of 15 digits
             Return 15 = cardNumber.Length
@@ -43,7 +42,7 @@ Public Class CreditCardValidator
         ElseIf (Regex.IsMatch(cardNumber, "^(300|301|302|303|304|305|36|38)")) AndAlso (_cardTypes And CardType.DinersClub) <> 0 Then
             ' Diners Club has 14 digits (Carte Blanche uses the same blocks of numbers and are 14 digits)
             Return 14 = cardNumber.Length
-        ElseIf (Regex.IsMatch(cardNumber, "^(2014|2149)")) AndAlso (_cardTypes And CardType.DinersClub) <> 0 Then
+        ElseIf (Regex.IsMatch(cardNumber, "^(2014|2149)")) AndAlso (_cardTypes And CardType.enRoute) <> 0 Then
             ' enRoute has 15 digits
             Return 15 = cardNumber.Length
         ElseIf (Regex.IsMatch(cardNumber, "^(6011)")) AndAlso (_cardTypes And CardType.Discover) <> 0 Then

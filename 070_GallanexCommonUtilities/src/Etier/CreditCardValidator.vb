@@ -16,8 +16,7 @@ Public Class CreditCardValidator
     Public Shared Function ValidateCardNumber(ByVal cardNumber As String) As Boolean
 
         ' Any exception returns False, so a Nothing input or a non-digit character such as a space
-        ' or dash fails the check. An empty string runs no loop iterations, so the total is 0 and
-        ' it returns True.
+        ' or dash fails the check. An empty string also returns False.
         Try
             ' Declare variables.
             Dim i As Integer
@@ -28,6 +27,7 @@ Public Class CreditCardValidator
 
             ' Get length of the card number.
             Dim cardNumberLength As Integer = cardNumber.Length
+            If cardNumberLength = 0 Then Return False
 
             ' Transfer the doubled digits of the card number into an array.
             For i = cardNumberLength - 2 To 0 Step -2
@@ -107,7 +107,7 @@ Public Class CreditCardValidator
             Return (14 = cardNumber.Length)
 
             ' Check for valid enRoute, if selected.
-        ElseIf (Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso ((_cardTypes And CardType.DinersClub) <> 0)) Then
+        ElseIf (Regex.IsMatch(cardNumber, "^(2014|2149)") AndAlso ((_cardTypes And CardType.enRoute) <> 0)) Then
             Return (15 = cardNumber.Length)
 
             ' Check for valid Discover, if selected.
