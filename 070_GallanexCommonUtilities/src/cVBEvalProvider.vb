@@ -61,6 +61,7 @@ Public Class cVBEvalProvider
             CodeToCompile.Append("Try" + vbCrLf)
             CodeToCompile.Append("Me.HostApplication = HostApplication" + vbCrLf)
             CodeToCompile.Append("Me.HostFramework = HostFramework" + vbCrLf)
+            CodeToCompile.Append("Me.CustomSubEntity = SubEntityItem" + vbCrLf)
             CodeToCompile.Append(vbCode + vbCrLf)
             CodeToCompile.Append("Catch ex As Exception" + vbCrLf)
             CodeToCompile.Append("Throw ex" + vbCrLf)
