@@ -67,9 +67,9 @@ Public Class frmRTFFind
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
 
         Dim found As Integer
-        ' Searching from one past the selection start moves past the current match, so repeated
-        ' clicks step through later matches.
-        Dim start As Integer = RichTextBox.SelectionStart + 1
+        ' When text is selected, searching from one past the selection start moves past the current
+        ' match, so repeated clicks step through later matches.
+        Dim start As Integer = RichTextBox.SelectionStart + If(RichTextBox.SelectionLength > 0, 1, 0)
         Dim options As RichTextBoxFinds = RichTextBoxFinds.None
 
         ' At or past the end of the text there is nothing left to search, so the end message is
@@ -88,7 +88,7 @@ Public Class frmRTFFind
 
         found = RichTextBox.Find(txtFind.Text, start, options)
 
-        If found > 0 Then Exit Sub
+        If found >= 0 Then Exit Sub
 
 NotFound:
 
