@@ -288,7 +288,8 @@ Public Class ursRTFEditor
         End If
 
         ' Colouring moves the selection and changes formatting. While attached, these handlers
-        ' would refresh the toolbar and raise IsDirtyChanged for every word.
+        ' would refresh the toolbar and raise IsDirtyChanged for every word; ColorLineNumber
+        ' attaches them again after each line.
         RemoveHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
         RemoveHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
         Do While (i < atline)
@@ -298,15 +299,12 @@ Public Class ursRTFEditor
 
             i = i + 1
         Loop
-        AddHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
-        AddHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
     End Sub
     Public Sub ColorLineNumber(ByVal LineIndex As Integer, ByVal lStart As Integer)
         Dim strTaken As [String]()
         Dim selRow As DataRow
 
-        ' These handlers are detached here and attached again only by ColorAllLines after its
-        ' loop.
+        ' These handlers are detached here and attached again at the end.
         RemoveHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
         RemoveHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
 
@@ -354,6 +352,8 @@ Public Class ursRTFEditor
         ' a keyword colour.
         RichTextBox1.SelectionColor = Color.Black
 
+        AddHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
+        AddHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
 
     End Sub
 

@@ -110,7 +110,7 @@ Public Class ursRTFEditor
         AddKeyWord("EXEC", Drawing.Color.Blue)
         AddKeyWord("EXECUTE", Drawing.Color.Blue)
         AddKeyWord("EXISTS", Drawing.Color.Blue)
-        AddKeyWord("vEXIT", Drawing.Color.Blue)
+        AddKeyWord("EXIT", Drawing.Color.Blue)
         AddKeyWord("FETCH", Drawing.Color.Blue)
         AddKeyWord("FILE", Drawing.Color.Blue)
         AddKeyWord("FILLFACTOR", Drawing.Color.Blue)
@@ -303,6 +303,10 @@ Public Class ursRTFEditor
             nLine += 1
         Loop
 
+        ' ColorLineNumber reattaches both handlers after each line, so they are detached once more
+        ' here to keep a single subscription of each.
+        RemoveHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
+        RemoveHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
         AddHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
         AddHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
     End Sub
@@ -362,6 +366,9 @@ Public Class ursRTFEditor
         RichTextBox1.SelectionStart = lSelectionStart
         RichTextBox1.SelectionLength = 0
         RichTextBox1.SelectionColor = Color.Black
+
+        AddHandler RichTextBox1.SelectionChanged, AddressOf RichTextBox1_SelectionChanged
+        AddHandler RichTextBox1.TextChanged, AddressOf RichTextBox1_TextChanged
     End Sub
 
 
@@ -674,10 +681,11 @@ Public Class ursRTFEditor
 
         ' Text format drops RTF formatting.
         RichTextBox1.Paste(df)
+        Dim nCaret As Integer = RichTextBox1.SelectionStart
 
         If Words.Rows.Count > 0 Then ColorAllLines()
 
-        RichTextBox1.Select(Math.Max(RichTextBox1.Text.Length - 1, 0), 0)
+        RichTextBox1.Select(nCaret, 0)
     End Sub
     Private Sub RichTextBox1_SelectionChanged( _
                 ByVal sender As Object, ByVal e As System.EventArgs)
