@@ -859,7 +859,7 @@ Public Class frmFieldBuilderMath
 
     ''' <summary>
     ''' Compiles and runs the editor text through CompilerDynamicVB and shows the returned value.
-    ''' Compile or run errors are swallowed without a message.
+    ''' Compile or run errors are logged and shown.
     ''' </summary>
     Private Sub uiBtnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnTest.Click
         Try
@@ -870,6 +870,8 @@ Public Class frmFieldBuilderMath
             MsgBox("Function returned: " + oRecord)
 
         Catch ex As Exception
+            LogError.Write(ex, "uiBtnTest_Click")
+            MessageBox.Show(ex.Message, "Compiler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -913,7 +915,7 @@ Public Class frmFieldBuilderMath
             ' runs, not when the template is inserted.
             Dim sCompareDate As String = "July 30, 2010"
             oBuilder.Append("If Date.Parse(""" + sCompareDate + """) < System.DateTime.Now() Then " & vbCrLf)
-            oBuilder.Append("    Return ""System.DateTime.Now()"" " & vbCrLf)
+            oBuilder.Append("    Return System.DateTime.Now() " & vbCrLf)
             oBuilder.Append("Else " & vbCrLf)
             oBuilder.Append("    Return ""FIELD_C"" " & vbCrLf)
             oBuilder.Append("End If " & vbCrLf)

@@ -901,7 +901,7 @@ Public Class frmFieldBuilderMath
         Dim sb As System.Text.StringBuilder = GenerateCannedRoutineReplaceField()
         ' This snippet goes through the clipboard so that it is pasted at the caret instead of
         ' replacing the formula. Whatever the user had copied is overwritten.
-        Clipboard.SetDataObject(sb)
+        Clipboard.SetDataObject(sb.ToString)
         TextControl1.Paste()
     End Sub
     Private Function GenerateCannedRoutineReplaceField() As System.Text.StringBuilder
@@ -938,8 +938,7 @@ Public Class frmFieldBuilderMath
             sDateVariable = "July 30, 2010"
 
             stb.Append("If Date.Parse(" + ControlChars.Quote + sDateVariable + ControlChars.Quote + ") < System.DateTime.Now() Then " + ControlChars.CrLf)
-            ' Both branches return string literals, so the snippet yields text rather than a Date.
-            stb.Append("    Return " + ControlChars.Quote + "System.DateTime.Now()" + ControlChars.Quote + " " + ControlChars.CrLf)
+            stb.Append("    Return System.DateTime.Now() " + ControlChars.CrLf)
             stb.Append("Else " + ControlChars.CrLf)
             stb.Append("    Return " + ControlChars.Quote + "FIELD_C" + ControlChars.Quote + " " + ControlChars.CrLf)
             stb.Append("End If " + ControlChars.CrLf)

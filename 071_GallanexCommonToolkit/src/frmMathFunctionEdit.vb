@@ -1105,7 +1105,8 @@ Public Class frmMathFunctionEdit
                 SyntaxEditorControl1.Focus()
             End If
         Catch ex As Exception
-
+            LogError.Write(ex, "uiBtnTest_Click")
+            MessageBox.Show(ex.Message, "Compiler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -1150,7 +1151,7 @@ Public Class frmMathFunctionEdit
     Private Sub UiBtnInsertFieldReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UiBtnInsertFieldReplace.Click
         Dim myStringBuilder As StringBuilder = GenerateCannedRoutineReplaceField()
         ' Of the canned routines, only this one is also placed on the clipboard.
-        Clipboard.SetDataObject(myStringBuilder)
+        Clipboard.SetDataObject(myStringBuilder.ToString)
         SyntaxEditorControl1.Text = myStringBuilder.ToString
     End Sub
 #End Region
@@ -1190,7 +1191,7 @@ Public Class frmMathFunctionEdit
             ' The sample date is parsed with Date.Parse, so the result depends on the current
             ' culture.
             sResultField.Append("If Date.Parse(""" & sExpiration & """) < System.DateTime.Now() Then " & vbCrLf)
-            sResultField.Append("    Return ""System.DateTime.Now()"" " & vbCrLf)
+            sResultField.Append("    Return System.DateTime.Now() " & vbCrLf)
             sResultField.Append("Else " & vbCrLf)
             sResultField.Append("    Return [FIELD_C] " & vbCrLf)
             sResultField.Append("End If " & vbCrLf)
