@@ -343,6 +343,10 @@ Public Property FieldName() As String
         RemoveHandler HostApplication.CurrentGroupChanged, RefreshDetailsEventHandler
         RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
         RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshDetailsEventHandler
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
     End Sub
     ''' <summary>
     ''' Relaxed delegate conversion lets the parameterless RefreshUI serve as an EventHandler. Both
@@ -395,10 +399,10 @@ Public Property FieldName() As String
             ' On cancel the properties stay as they were and False is returned.
             If wzdSelectField.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK Then
 
-                ' FieldName is assigned while TableName still holds its value from before the
-                ' wizard, and its setter binds against that table.
-                Me.FieldName = wzdSelectField.GetFieldName
+                ' TableName is assigned first, so the FieldName setter binds against the table
+                ' chosen in the wizard.
                 Me.TableName = wzdSelectField.GetTableName
+                Me.FieldName = wzdSelectField.GetFieldName
                 Me.FormatString = wzdSelectField.GetFormatString
 
             Else
