@@ -274,8 +274,8 @@ Imports System.Drawing
         End Get
         Set(ByVal value As String)
             _PickListTable = value
-            ' This only repaints the panel. The pickers keep the table they were built with
-            ' until the next InitControls.
+            ' The pickers are rebuilt so they use the new table, then the panel is repainted.
+            InitControls()
             Me.Invalidate()
         End Set
     End Property
@@ -330,7 +330,7 @@ Imports System.Drawing
             ' The wizard runs only while no fields are configured. Once CascadingFields is
             ' set, reopening the layout goes straight to the rebuild.
             If CascadingFields = String.Empty Then
-                Dim makelist As wzdDropdownCascade = New wzdDropdownCascade(Me, HostFramework)
+                Using makelist As wzdDropdownCascade = New wzdDropdownCascade(Me, HostFramework)
                 If makelist.ShowDialog() = DialogResult.OK Then
 
 
@@ -346,6 +346,7 @@ Imports System.Drawing
                     ' every chosen value to the pickers.
                     InitControls()
                 End If
+                End Using
                 ' This is cleared whether the wizard was confirmed or cancelled.
                 RunDesignerWizard = False
             Else
@@ -370,17 +371,18 @@ Imports System.Drawing
 
     Friend Sub InitControls()
         Try
-            ' An empty field list returns before Controls.Clear, so any pickers already on the
-            ' panel stay.
-            If String.IsNullOrEmpty(Me.CascadingFields) Then Exit Sub
+            ' An empty field list removes any pickers already on the panel and returns.
+            If String.IsNullOrEmpty(Me.CascadingFields) Then
+                ClearCascadeControls()
+                Exit Sub
+            End If
             EntityManager = Gallanex.Common.Classes.CustomSubEntity.GetEntityManager(HostFramework, EntityName)
 
             ' The setters call this method repeatedly, so old captions and pickers are removed
             ' before the new set is added.
-            Me.Controls.Clear()
-            ' Entries look like "caption:field", separated by "|" or ",". A blank entry, or
-            ' one without ":", makes the second Substring throw. The catch logs it, and
-            ' pickers added before that entry remain.
+            ClearCascadeControls()
+            ' Entries look like "source:field", separated by "|" or ","; one without ":"
+            ' names the field alone.
             Dim fields() As String = CascadingFields.Split(New Char() {"|"c, ","c})
             Dim leftloc = 5
             Dim toploc = 15
@@ -390,7 +392,13 @@ Imports System.Drawing
             For Each s As String In fields
 
                 Dim actDataName As String = s.ToString.Substring(s.ToString.IndexOf(":") + 1)
-                Dim lablname As String = s.ToString.Substring(0, s.ToString.IndexOf(":"))
+                Dim lablname As String = s.ToString.Substring(0, System.Math.Max(s.ToString.IndexOf(":"), 0))
+
+                ' This overwrites the cached descriptor that the DBFieldDescriptor property
+                ' returns. After the loop it holds the last field's descriptor. An entry whose
+                ' field is not found (a blank entry, or a source cut at a comma) is skipped.
+                Me._DBFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetDBFieldDescriptorByANYString(actDataName, EntityManager)
+                If Me._DBFieldDescriptor Is Nothing Then Continue For
 
                 Dim ctrlLabel As New LabelGallanex
                 ' The suffix is the hex hash of the current time text. The caption and the
@@ -406,11 +414,6 @@ Imports System.Drawing
 
                 Dim ctrlBC As New Gallanex.Common.Classes.CustomControls.BaseControl()
                 ctrlBC.Name = Convert.ToString("cbocascade") & actDataName & "_" & DateTime.Now.ToString.GetHashCode.ToString("x").ToUpper()
-
-                ' This overwrites the cached descriptor that the DBFieldDescriptor property
-                ' returns. After the loop it holds the last field's descriptor. If the field
-                ' is not found, the ColumnName read below throws and the rebuild stops there.
-                Me._DBFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetDBFieldDescriptorByANYString(actDataName, EntityManager)
 
                 ctrlBC.EntityManager = EntityManager
 
@@ -451,6 +454,15 @@ Imports System.Drawing
         Catch ex As Exception
             LogError.Write(ex, "PluginMode.LoadControls")
         End Try
+    End Sub
+
+    Private Sub ClearCascadeControls()
+        Dim old(Me.Controls.Count - 1) As Control
+        Me.Controls.CopyTo(old, 0)
+        Me.Controls.Clear()
+        For Each c As Control In old
+            c.Dispose()
+        Next
     End Sub
 
     Friend Sub SavePreferences()
