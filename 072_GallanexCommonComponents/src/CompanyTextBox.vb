@@ -220,6 +220,10 @@ Public Class CompanyTextBox
 
     Public Sub Me_Disposed() Handles MyBase.Disposed
         RemoveHandler Me.HostApplication.CurrentContactChanged, Me.RefreshListDetailsEventHandler
+        RemoveHandler Me.HostApplication.CurrentCompanyChanged, Me.RefreshListDetailsEventHandler
+        RemoveHandler Me.HostApplication.CurrentGroupChanged, Me.RefreshListDetailsEventHandler
+        RemoveHandler Me.HostApplication.CurrentOpportunityChanged, Me.RefreshListDetailsEventHandler
+        RemoveHandler Me.HostApplication.ApplicationState.LayoutLoaded, AddressOf Me.ACTAppState_LayoutLoaded
     End Sub
 
     Public Property HostControl() As System.Windows.Forms.Control Implements IHostControlBoundComponent.HostControl
