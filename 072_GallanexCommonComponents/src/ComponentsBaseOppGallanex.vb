@@ -46,17 +46,16 @@ Public Class ComponentsBaseOppGallanex
     End Sub
 
 #Region "ACT! Component Properties"
-    Private _HostControl As IHostControlBoundComponent
+    Private _HostControl As Windows.Forms.Control
     ''' <summary>
-    ''' The stored value is typed as IHostControlBoundComponent, so assigning a control that does
-    ''' not implement it throws InvalidCastException.
+    ''' The control that hosts this component, stored as assigned by the host.
     ''' </summary>
     Public Property HostControl() As Windows.Forms.Control Implements IHostControlBoundComponent.HostControl
         Get
             Return _HostControl
         End Get
         Set(ByVal value As Windows.Forms.Control)
-            _HostControl = DirectCast(value, IHostControlBoundComponent)
+            _HostControl = value
         End Set
     End Property
 
@@ -137,7 +136,7 @@ Public Class ComponentsBaseOppGallanex
             ' Built on first read and then cached; assigning Nothing makes the next read build it
             ' again from the preference path, workgroup path and current database.
             If _PreferencesImpact Is Nothing Then
-                PreferencesImpact = New Preferences_Impact(GetPreferencePath() & "\" & GallanexSupportFolder & "Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
+                _PreferencesImpact = New Preferences_Impact(GetPreferencePath() & "\" & GallanexSupportFolder & "Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
             End If
             Return _PreferencesImpact
         End Get
@@ -219,6 +218,7 @@ Public Class ComponentsBaseOppGallanex
     ''' </summary>
     Private Sub RemoveComponent()
         Try
+            DetachLayoutHandlers()
             If usrComponentControlGeneric IsNot Nothing Then
                 usrComponentControlGeneric.RemoveAllHandlers()
                 Me.Controls.Remove(usrComponentControlGeneric)
@@ -228,6 +228,13 @@ Public Class ComponentsBaseOppGallanex
             LogError.Write(ex, "removeControl")
         End Try
 
+    End Sub
+
+    Private Sub DetachLayoutHandlers()
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
     End Sub
     ''' <summary>
     ''' Creates the run-time list once. Calling it again only reloads preferences and leaves an
@@ -255,6 +262,7 @@ Public Class ComponentsBaseOppGallanex
                 usrComponentControlGeneric.Dock = System.Windows.Forms.DockStyle.Fill
                 usrComponentControlGeneric.BringToFront()
                 ' The layout events are subscribed only on the path that builds a new list.
+                DetachLayoutHandlers()
                 AddHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
                 AddHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
                 AddHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded

@@ -98,7 +98,7 @@ Public Class ComponentsBaseOppProductGallanex
             ' Built on first read and then cached; assigning Nothing makes the next read build it
             ' again.
             If _PreferencesImpact Is Nothing Then
-                PreferencesImpact = New Preferences_Impact(GetPreferencePath() & "\" & GallanexSupportFolder & "Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
+                _PreferencesImpact = New Preferences_Impact(GetPreferencePath() & "\" & GallanexSupportFolder & "Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
             End If
             Return _PreferencesImpact
         End Get
