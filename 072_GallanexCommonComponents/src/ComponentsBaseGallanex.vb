@@ -720,7 +720,7 @@ Partial Public Class ComponentsBaseGallanex
                     usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
-                Case LayoutType.OpportunityDetailView And ActWindowName = "OpportunityDetailView"
+                Case LayoutType.OpportunityDetailView And ActWindowName = "Opportunity Detail"
 
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()

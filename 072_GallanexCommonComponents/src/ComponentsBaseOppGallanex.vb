@@ -373,7 +373,7 @@ Public Class ComponentsBaseOppGallanex
                     usrComponentControlGeneric.RemoveAllHandlers()
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
                     usrComponentControlGeneric = Nothing
-                Case LayoutType.OpportunityDetailView And CBool(currentForm = "OpportunityDetailView")
+                Case LayoutType.OpportunityDetailView And CBool(currentForm = "Opportunity Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
                     usrComponentControlGeneric = Nothing

@@ -45,13 +45,13 @@ Public Class ComponentsBaseOppProductGallanex
     End Sub
 
 #Region "ACT! Component Properties"
-    Private _HostControl As IHostControlBoundComponent
+    Private _HostControl As Windows.Forms.Control
     Public Property HostControl() As Windows.Forms.Control Implements IHostControlBoundComponent.HostControl
         Get
             Return _HostControl
         End Get
         Set(ByVal value As Windows.Forms.Control)
-            _HostControl = DirectCast(value, IHostControlBoundComponent)
+            _HostControl = value
         End Set
     End Property
 
@@ -179,6 +179,10 @@ Public Class ComponentsBaseOppProductGallanex
                 Me.Controls.Remove(usrComponentControlGeneric)
                 usrComponentControlGeneric = Nothing
             End If
+            RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+            RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+            RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+            RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
         Catch ex As Exception
             LogError.Write(ex, "removeControl")
         End Try
@@ -202,6 +206,10 @@ Public Class ComponentsBaseOppProductGallanex
                 Me.Controls.Add(usrComponentControlGeneric)
                 usrComponentControlGeneric.Dock = System.Windows.Forms.DockStyle.Fill
                 usrComponentControlGeneric.BringToFront()
+                RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+                RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+                RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+                RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
                 AddHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
                 AddHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
                 AddHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
@@ -315,7 +323,7 @@ Public Class ComponentsBaseOppProductGallanex
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
                     usrComponentControlGeneric = Nothing
-                Case LayoutType.OpportunityDetailView And CBool(currentForm = "OpportunityDetailView")
+                Case LayoutType.OpportunityDetailView And CBool(currentForm = "Opportunity Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
                     usrComponentControlGeneric = Nothing
