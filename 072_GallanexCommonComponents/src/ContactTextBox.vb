@@ -37,10 +37,11 @@ Public Class ContactTextBox
     Set(ByVal value As String)
       _FieldName = value
       Try
-        ' Only runs while no descriptor is resolved, so the event handlers are attached once
-        ' rather than on every assignment.
-        If ContactFieldDescriptor Is Nothing Then
-          ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(value, HostFramework)
+        ' The descriptor is resolved on every assignment, but the event handlers are attached
+        ' only while no descriptor was resolved, so they are attached once.
+        Dim AttachHandlers As Boolean = ContactFieldDescriptor Is Nothing
+        ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(value, HostFramework)
+        If AttachHandlers Then
           ' Removing first keeps a repeated subscription from refreshing the box twice per
           ' opportunity change.
           RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
@@ -133,6 +134,10 @@ Public Class ContactTextBox
   Public Sub Me_Disposed() Handles Me.Disposed
     ' Stops the application from calling RefreshUI on a disposed control.
     RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+    RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+    RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+    RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+    RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
   End Sub
 
   Public Property HostControl() As System.Windows.Forms.Control Implements Act.Shared.ComponentModel.IHostControlBoundComponent.HostControl
