@@ -334,6 +334,29 @@ Imports Gallanex.Common.Classes.Preferences_Component
     Public Sub Me_Disposed() Handles Me.Disposed
 
         RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+        RemoveHandler HostApplication.CurrentContactChanged, RefreshDetailsEventHandler
+        RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
+        RemoveHandler HostApplication.CurrentCompanyChanged, RefreshDetailsEventHandler
+        RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
+        RemoveHandler HostApplication.CurrentGroupChanged, RefreshDetailsEventHandler
+        RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+        RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshDetailsEventHandler
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
+        If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
+            RemoveHandler HostApplication.ApplicationState.CurrentContact.Fields.FieldChanged, AddressOf Master_FieldChanged
+        End If
+        If HostApplication.ApplicationState.CurrentCompany IsNot Nothing Then
+            RemoveHandler HostApplication.ApplicationState.CurrentCompany.Fields.FieldChanged, AddressOf Master_FieldChanged
+        End If
+        If HostApplication.ApplicationState.CurrentGroup IsNot Nothing Then
+            RemoveHandler HostApplication.ApplicationState.CurrentGroup.Fields.FieldChanged, AddressOf Master_FieldChanged
+        End If
+        If HostApplication.ApplicationState.CurrentOpportunity IsNot Nothing Then
+            RemoveHandler HostApplication.ApplicationState.CurrentOpportunity.Fields.FieldChanged, AddressOf Master_FieldChanged
+        End If
     End Sub
 
     ''' <summary>
