@@ -454,7 +454,7 @@ Public Class ListOfSecondayContacts
 
     Public Shared ReadOnly Property LayoutToolboxFriendlyName As String
         Get
-            Return "I-List Documents"
+            Return "I-List Secondary Contacts"
         End Get
     End Property
     Public Sub New()
