@@ -373,6 +373,17 @@ Public Class RadioGroup
 
        Public Sub Me_Disposed() Handles Me.Disposed
            RemoveHandler HostApplication.CurrentContactChanged, Me.RefreshListDetailsEventHandler
+           RemoveHandler HostApplication.CurrentContactChanged, Me.RefreshDetailsEventHandler
+           RemoveHandler HostApplication.CurrentCompanyChanged, Me.RefreshListDetailsEventHandler
+           RemoveHandler HostApplication.CurrentCompanyChanged, Me.RefreshDetailsEventHandler
+           RemoveHandler HostApplication.CurrentGroupChanged, Me.RefreshListDetailsEventHandler
+           RemoveHandler HostApplication.CurrentGroupChanged, Me.RefreshDetailsEventHandler
+           RemoveHandler HostApplication.CurrentOpportunityChanged, Me.RefreshListDetailsEventHandler
+           RemoveHandler HostApplication.CurrentOpportunityChanged, Me.RefreshDetailsEventHandler
+           RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+           RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+           RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+           RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
        End Sub
 
        ''' <summary>
@@ -415,8 +426,8 @@ Public Class RadioGroup
                ' Cancelling returns False and leaves the control's field, table, font and items
                ' as they were.
                If WizDialog.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK Then
-                   Me.FieldName = WizDialog.GetFieldName
                    Me.TableName = WizDialog.GetTableName
+                   Me.FieldName = WizDialog.GetFieldName
                    Me.Font = WizDialog.GetRadioGroup.Font
                    Me.Properties.Columns = WizDialog.GetRadioGroup.Properties.Columns
                    ' The existing items are cleared first so the wizard's items replace them
