@@ -46,6 +46,7 @@ Partial Public Class RichEditControlBaseGallanex
     Private OpportunityFieldDescriptor As MutableEntityFieldDescriptor
 
     Private RefreshListDetailsEventHandler As EventHandler = AddressOf RefreshUI
+    Private Refreshing As Boolean
 
 #End Region
 
@@ -153,28 +154,39 @@ Partial Public Class RichEditControlBaseGallanex
         Set(ByVal Value As String)
             _FieldName = Value
             Try
-                ' This runs only while all four descriptors are Nothing, so the first
-                ' FieldName whose lookup succeeds fixes the field and its handlers; later
-                ' assignments change only _FieldName. TableName must already be set, because
-                ' it selects which lookup and which record events are used.
+                ContactFieldDescriptor = Nothing
+                CompanyFieldDescriptor = Nothing
+                GroupFieldDescriptor = Nothing
+                OpportunityFieldDescriptor = Nothing
+                ' Each FieldName change clears the descriptors above and binds the field again;
+                ' each handler is removed before it is added, so it stays attached once.
+                ' TableName must already be set, because it selects which lookup and which
+                ' record events are used.
                 If ContactFieldDescriptor Is Nothing And CompanyFieldDescriptor Is Nothing And GroupFieldDescriptor Is Nothing And OpportunityFieldDescriptor Is Nothing Then
                     Select Case TableName
                         Case ACTTableName.Contacts
                             ContactFieldDescriptor = Gallanex.Common.Classes.Contacts.GetContactFieldDescriptorByANY(Value, HostFramework)
+                            RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
 
                         Case ACTTableName.Companies
                             CompanyFieldDescriptor = Gallanex.Common.Classes.Companies.GetCompanyFieldDescriptorByANY(Value, HostFramework)
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
 
                         Case ACTTableName.Groups
                             GroupFieldDescriptor = Gallanex.Common.Classes.Groups.GetGroupFieldDescriptorByANY(Value, HostFramework)
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
 
                         Case ACTTableName.Opportunities
                             ' The opportunity lookup takes the framework first and the field
                             ' name second, the reverse of the other three lookups.
                             OpportunityFieldDescriptor = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, Value)
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentOpportunityChanging, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentOpportunityPresentationChanged, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanging, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityPresentationChanged, RefreshListDetailsEventHandler
@@ -185,6 +197,10 @@ Partial Public Class RichEditControlBaseGallanex
                     ' The layout events are wired for every table type. LayoutLoaded is the
                     ' only place UpdateField gets attached, so edits are saved only after a
                     ' layout load that follows this setter.
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
                     AddHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
                     AddHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
                     AddHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
@@ -207,6 +223,7 @@ Partial Public Class RichEditControlBaseGallanex
     ''' </summary>
     Private Sub UpdateField(ByVal RtfText As String)
         Try
+            If Refreshing Then Exit Sub
             Select Case TableName
                 Case ACTData.ACTTableName.Contacts
                     If Not HostApplication.ApplicationState.CurrentContact Is Nothing Then ContactFieldDescriptor.SetValue(HostApplication.ApplicationState.CurrentContact, RtfText)
@@ -225,11 +242,12 @@ Partial Public Class RichEditControlBaseGallanex
     ''' <summary>
     ''' Clearing first means the editor shows empty, rather than the previous record's text,
     ''' when the current view is not the detail view of TableName, there is no current record,
-    ''' or the read fails.
+    ''' or the read fails. Write-back is held off while the record is read into the editor.
     ''' </summary>
     Private Sub RefreshUI()
         Try
 
+            Refreshing = True
             usrRTFEditor.ValueTXT = ""
 
             Dim val As String = String.Empty
@@ -263,6 +281,8 @@ Partial Public Class RichEditControlBaseGallanex
             End If
         Catch ex As Exception
             LogError.Write(ex, "RichEditControlBaseGallanex:RefreshUI")
+        Finally
+            Refreshing = False
         End Try
     End Sub
 #End Region
@@ -317,6 +337,11 @@ Partial Public Class RichEditControlBaseGallanex
         RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
         RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
         RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
 
         RemoveHandler usrRTFEditor.RTFTextChanged, AddressOf UpdateField
     End Sub
@@ -536,15 +561,16 @@ Partial Public Class RichEditControlBaseGallanex
                 ' In VB a Nothing string compares equal to String.Empty, so a FieldName that
                 ' was never assigned also opens the picker.
                 If FieldName = String.Empty Then 'if the control does not have FieldName set then it is beening added for the first time.
-                    Dim SkinMemPref As New frmSelectCustomField(HostApplication, HostFramework, TableName, CType(5, Act.Framework.Database.FieldDataType))
+                    Using SkinMemPref As New frmSelectCustomField(HostApplication, HostFramework, TableName, CType(5, Act.Framework.Database.FieldDataType))
                     If SkinMemPref.ShowDialog(HostApplication) = DialogResult.OK Then
-                        FieldName = SkinMemPref.GetFieldName
                         TableName = SkinMemPref.GetTableName
+                        FieldName = SkinMemPref.GetFieldName
                     Else
                         'cancel adding this control
                         Me.BackColor = Color.Gray
                         Return False
                     End If
+                    End Using
                 End If
             End If
             If Me.DesignMode Then

@@ -88,10 +88,13 @@ Public Property FieldName() As String
         Set(ByVal Value As String)
             _FieldName = Value
             Try
-                ' Fields are bound only while no descriptor is set. Once one resolves, later
-                ' changes to FieldName or TableName only store the name and keep the first
-                ' binding. TableName must already hold the target table when this runs, because
-                ' the Select reads it.
+                ' Each assignment drops the earlier binding and binds the field again. TableName
+                ' must already hold the target table when this runs, because the Select reads it.
+                Me_Disposed()
+                ContactFieldDescriptor = Nothing
+                CompanyFieldDescriptor = Nothing
+                GroupFieldDescriptor = Nothing
+                OpportunityFieldDescriptor = Nothing
                 If ContactFieldDescriptor Is Nothing And CompanyFieldDescriptor Is Nothing And GroupFieldDescriptor Is Nothing And OpportunityFieldDescriptor Is Nothing Then
                     Select Case TableName
                         Case ACTTableName.CONTACT
@@ -394,7 +397,7 @@ Public Property FieldName() As String
                         TableName = ACTTableName.OPPORTUNITY
                 End Select
             End If
-            Dim wzdSelectField As New wzdSelectDateField(HostApplication, HostFramework, TableName, FieldDataType.DateValue, False, True)
+            Using wzdSelectField As New wzdSelectDateField(HostApplication, HostFramework, TableName, FieldDataType.DateValue, False, True)
 
             ' On cancel the properties stay as they were and False is returned.
             If wzdSelectField.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK Then
@@ -408,6 +411,7 @@ Public Property FieldName() As String
             Else
                 Return False
             End If
+            End Using
 
             ' At design time the label shows the bound field name instead of an age.
             If DesignMode Then

@@ -61,17 +61,17 @@ Public Class CompanyTextBox
         Set(ByVal value As String)
             _FieldName = value
             Try
-                ' Handlers are attached only when no descriptor exists yet. Once one is
-                ' resolved, later values change only _FieldName, and the descriptor and
-                ' subscriptions stay as first set.
-                If CompanyFieldDescriptor Is Nothing Then
-                    Me.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, Me.HostFramework)
-                    ' An unresolvable name falls back to the "Company" field, and _FieldName
-                    ' is overwritten so the property reports the field actually shown.
-                    If Me.CompanyFieldDescriptor Is Nothing Then
-                        CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY("Company", Me.HostFramework)
-                        _FieldName = "Company"
-                    End If
+                ' The descriptor is resolved on every assignment, but the handlers are attached
+                ' only while no descriptor was resolved, so they are attached once.
+                Dim AttachHandlers As Boolean = CompanyFieldDescriptor Is Nothing
+                Me.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, Me.HostFramework)
+                ' An unresolvable name falls back to the "Company" field, and _FieldName
+                ' is overwritten so the property reports the field actually shown.
+                If Me.CompanyFieldDescriptor Is Nothing Then
+                    CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY("Company", Me.HostFramework)
+                    _FieldName = "Company"
+                End If
+                If AttachHandlers Then
                     ' The record-change event is chosen from the view current when FieldName
                     ' is first set. Any other view listens to contact changes.
                     Select Case Me.HostApplication.CurrentViewName
@@ -251,13 +251,14 @@ Public Class CompanyTextBox
     Friend Overloads Function LoadPreferences() As Boolean
         Try
             ' The selector opens on the Companies table with the current FieldName passed in.
-            Dim CompanyFieldSelector As wzdSelectField = New wzdSelectField(Me.HostApplication, Me.HostFramework, ACTData.ACTTableName.Companies, Database.FieldDataType.Text, True, Me.FieldName)
+            Using CompanyFieldSelector As wzdSelectField = New wzdSelectField(Me.HostApplication, Me.HostFramework, ACTData.ACTTableName.Companies, Database.FieldDataType.Text, True, Me.FieldName)
             ' Cancelling returns False and keeps the existing FieldName.
             If CompanyFieldSelector.ShowDialog(Me.HostApplication) = DialogResult.OK Then
                 Me.FieldName = CompanyFieldSelector.GetFieldName
             Else
                 Return False
             End If
+            End Using
             If Me.DesignMode Then
                 Me.Text = Me.FieldName
             End If

@@ -178,7 +178,7 @@ Public Class ContactTextBox
       If Name <> String.Empty Then
 
         If FieldName = String.Empty Then
-          Dim cT As New wzdSelectDateField(HostApplication, HostFramework, ACTData.ACTTableName.Contact, Database.FieldDataType.Text, True, False)
+          Using cT As New wzdSelectDateField(HostApplication, HostFramework, ACTData.ACTTableName.Contact, Database.FieldDataType.Text, True, False)
           If cT.ShowDialog(HostApplication) = DialogResult.OK Then
             FieldName = cT.GetFieldName
           Else
@@ -186,6 +186,7 @@ Public Class ContactTextBox
             BackColor = Drawing.Color.Gray
             Return False
           End If
+          End Using
         End If
       End If
       ' In the designer the box shows the chosen field name instead of contact data.

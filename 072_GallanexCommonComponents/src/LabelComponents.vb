@@ -54,8 +54,12 @@ Imports Gallanex.Common.Classes.Preferences_Component
         Set(value As String)
             _FieldName = value
             Try
-                ' Descriptor lookup and event wiring run only while no descriptor is resolved;
-                ' once one is set, later assignments change only _FieldName.
+                ' Each assignment drops the earlier binding and binds the field again.
+                Me_Disposed()
+                ContactFieldDescriptor = Nothing
+                CompanyFieldDescriptor = Nothing
+                GroupFieldDescriptor = Nothing
+                OpportunityFieldDescriptor = Nothing
                 If ContactFieldDescriptor Is Nothing And CompanyFieldDescriptor Is Nothing And GroupFieldDescriptor Is Nothing And OpportunityFieldDescriptor Is Nothing Then
                     Select Case TableName
 
@@ -81,8 +85,8 @@ Imports Gallanex.Common.Classes.Preferences_Component
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshDetailsEventHandler
                     End Select
 
-                    ' The layout handlers are attached once with the descriptor lookup, so they
-                    ' are not stacked by repeated FieldName assignments.
+                    ' Me_Disposed above removed them first, so they are not stacked by
+                    ' repeated FieldName assignments.
                     AddHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
                     AddHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
                     AddHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
@@ -412,14 +416,13 @@ Imports Gallanex.Common.Classes.Preferences_Component
                         End Select
 
                     End If
-                    Dim w As New wzdSelectDateField(HostApplication, HostFramework, TableName, FieldDataType.Date, False, False)
+                    Using w As New wzdSelectDateField(HostApplication, HostFramework, TableName, FieldDataType.Date, False, False)
                     If w.ShowDialog(HostApplication) = System.Windows.Forms.DialogResult.OK Then
-                        ' FieldName is assigned before TableName; the setter resolves the
-                        ' descriptor against the table in effect at that moment, which is the one
-                        ' the wizard was opened with.
+                        ' TableName is assigned first, so the FieldName setter resolves the
+                        ' descriptor against the table chosen in the wizard.
+                        Me.TableName = w.GetTableName
                         Me.FieldName = w.GetFieldName
 
-                        Me.TableName = w.GetTableName
                         Me.FormatString = w.GetFormatString
                     Else
                         ' A gray background marks a label left without a field after the wizard
@@ -427,6 +430,7 @@ Imports Gallanex.Common.Classes.Preferences_Component
                         Me.BackColor = Color.Gray
                         Return False
                     End If
+                    End Using
 
                 End If
             End If

@@ -111,10 +111,13 @@ Public Class RadioGroup
            Set(ByVal value As String)
                Me._FieldName = value
                Try
-                   ' The lookup and event wiring below run only while all four descriptors are
-                   ' Nothing. Only the first assignment of FieldName binds the control; later
-                   ' assignments change the stored name but keep the first table's descriptor and
-                   ' subscriptions.
+                   ' Each assignment drops the earlier descriptor and subscriptions and binds the
+                   ' field again.
+                   Me_Disposed()
+                   Me.ContactFieldDescriptor = Nothing
+                   Me.CompanyFieldDescriptor = Nothing
+                   Me.GroupFieldDescriptor = Nothing
+                   Me.OpportunityFieldDescriptor = Nothing
                    If Me.ContactFieldDescriptor Is Nothing And Me.CompanyFieldDescriptor Is Nothing And Me.GroupFieldDescriptor Is Nothing And Me.OpportunityFieldDescriptor Is Nothing Then
                        ' TableName must already hold the target table when FieldName is set,
                        ' because this Select reads it to choose which descriptor to look up and
@@ -405,8 +408,6 @@ Public Class RadioGroup
 
        Friend Function LoadPreferences() As Boolean
            Try
-               Dim WizDialog As wzdSelectRadioGroup
-
                ' Contact is taken as not yet chosen and replaced by the table of the current
                ' detail view. Any other table is kept, and an unlisted view leaves Contact.
                If Me.TableName = ACTTableName.Contact Then
@@ -421,7 +422,7 @@ Public Class RadioGroup
                            Me.TableName = ACTTableName.Opportunity
                    End Select
                End If
-               WizDialog = New wzdSelectRadioGroup(HostApplication, HostFramework, Nothing, Me.TableName, CType(7, FieldDataType), Me.FieldName, Me)
+               Using WizDialog As New wzdSelectRadioGroup(HostApplication, HostFramework, Nothing, Me.TableName, CType(7, FieldDataType), Me.FieldName, Me)
 
                ' Cancelling returns False and leaves the control's field, table, font and items
                ' as they were.
@@ -441,6 +442,7 @@ Public Class RadioGroup
                Else
                    Return False
                End If
+               End Using
 
                If Me.DesignMode Then
                    Me.Text = Me.FieldName

@@ -45,6 +45,7 @@ Public Class RichEditControlBaseGallanex
     ''' args.
     ''' </summary>
     Private RefreshListDetailsEventHandler As EventHandler = AddressOf RefreshUI
+    Private Refreshing As Boolean
 
 #End Region 'Declarations ----------------------------------------------------------------------
 
@@ -116,6 +117,10 @@ Public Class RichEditControlBaseGallanex
         Set(ByVal Value As String)
             _FieldName = Value
             Try
+                ContactFieldDescriptor = Nothing
+                CompanyFieldDescriptor = Nothing
+                GroupFieldDescriptor = Nothing
+                OpportunityFieldDescriptor = Nothing
 
                 'determine field descripator
                 If (ContactFieldDescriptor Is Nothing And _
@@ -124,8 +129,8 @@ Public Class RichEditControlBaseGallanex
                     OpportunityFieldDescriptor Is Nothing) Then
 
                     ' The lookup reads TableName as it stands now, so TableName must already hold
-                    ' the target table. Once any descriptor is set, later FieldName changes only
-                    ' update _FieldName and keep the first descriptor.
+                    ' the target table. Each FieldName change clears the descriptors above and
+                    ' resolves the descriptor again.
                     Select Case TableName
                         Case Gallanex.Common.Classes.ACTData.ACTTableName.Contacts
                             ContactFieldDescriptor = Gallanex.Common.Classes.Contacts.GetContactFieldDescriptorByANY(Value, HostFramework)
@@ -136,19 +141,26 @@ Public Class RichEditControlBaseGallanex
 
                         Case Gallanex.Common.Classes.ACTData.ACTTableName.Companies
                             CompanyFieldDescriptor = Gallanex.Common.Classes.Companies.GetCompanyFieldDescriptorByANY(Value, HostFramework)
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
 
                         Case Gallanex.Common.Classes.ACTData.ACTTableName.Groups
                             GroupFieldDescriptor = Gallanex.Common.Classes.Groups.GetGroupFieldDescriptorByANY(Value, HostFramework)
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
 
                         Case Gallanex.Common.Classes.ACTData.ACTTableName.Opportunities
                             OpportunityFieldDescriptor = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, Value)
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                     End Select
 
                     ' LayoutLoaded attaches the write-back and LayoutChanging detaches it. Edits
                     ' reach the record only between a layout load and the next layout change.
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanged, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutChanged)
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanging, New ActApplicationState.LayoutChangingHandler(AddressOf ACTAppState_LayoutChanging)
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoaded, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoaded)
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoading, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoading)
                     AddHandler HostApplication.ApplicationState.LayoutChanged, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutChanged)
                     AddHandler HostApplication.ApplicationState.LayoutChanging, New ActApplicationState.LayoutChangingHandler(AddressOf ACTAppState_LayoutChanging)
                     AddHandler HostApplication.ApplicationState.LayoutLoaded, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoaded)
@@ -169,6 +181,7 @@ Public Class RichEditControlBaseGallanex
     ''' </summary>
     Private Sub UpdateField(ByVal RtfText As String)
         Try
+            If Refreshing Then Exit Sub
             Select Case TableName
                 Case Classes.ACTData.ACTTableName.Contacts
                     If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then ContactFieldDescriptor.SetValue(HostApplication.ApplicationState.CurrentContact, RtfText)
@@ -204,6 +217,8 @@ Public Class RichEditControlBaseGallanex
 
             ' Cleared before the read so that a missing record, an unmatched table or a failed
             ' read leaves the box empty instead of showing the previous record's text.
+            ' Write-back is held off while the record is read into the editor.
+            Refreshing = True
             Me.usrRTFEditor.ValueTXT = ""
 
             Dim FieldText As String = String.Empty
@@ -233,7 +248,9 @@ Public Class RichEditControlBaseGallanex
                 If FieldText.StartsWith("{\rtf") Then
                     Me.usrRTFEditor.ValueRTF = FieldText
                 ElseIf FieldText.StartsWith("<") Then
-                    Me.usrRTFEditor.ValueRTF = Gallanex.Common.Classes.RTF.ConvertMEMOtoASC(FieldText, New RichTextBox)
+                    Using rtbConvert As New RichTextBox
+                        Me.usrRTFEditor.ValueRTF = Gallanex.Common.Classes.RTF.ConvertMEMOtoASC(FieldText, rtbConvert)
+                    End Using
                 Else
                     Me.usrRTFEditor.ValueTXT = FieldText
                 End If
@@ -243,6 +260,8 @@ Public Class RichEditControlBaseGallanex
 
         Catch ex As Exception
             LogError.Write(ex, "RichEditControlBaseGallanex:RefreshUI")
+        Finally
+            Refreshing = False
         End Try
     End Sub
 
@@ -296,6 +315,11 @@ Public Class RichEditControlBaseGallanex
         RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
         RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
 
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutChanged)
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, New ActApplicationState.LayoutChangingHandler(AddressOf ACTAppState_LayoutChanging)
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoaded)
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, New ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoading)
+
         RemoveHandler Me.usrRTFEditor.RTFTextChanged, AddressOf UpdateField
 
     End Sub
@@ -312,16 +336,17 @@ Public Class RichEditControlBaseGallanex
     ''' </summary>
     Friend Shadows Function LoadPreferences() As Boolean
         Try
-            Dim dlgField As New wzdSelectDateField(HostApplication, HostFramework, Me.TableName, Act.Framework.Database.FieldDataType.Memo)
-            If dlgField.ShowDialog(HostApplication) = DialogResult.OK Then
-                ' FieldName's setter resolves the descriptor against TableName before the next
-                ' line updates it.
-                Me.FieldName = dlgField.GetFieldName
-                Me.TableName = dlgField.GetTableName
-            Else
-                Me.BackColor = Color.Gray
-                Return False
-            End If
+            Using dlgField As New wzdSelectDateField(HostApplication, HostFramework, Me.TableName, Act.Framework.Database.FieldDataType.Memo)
+                If dlgField.ShowDialog(HostApplication) = DialogResult.OK Then
+                    ' TableName is set first so FieldName's setter resolves the descriptor against
+                    ' the chosen table.
+                    Me.TableName = dlgField.GetTableName
+                    Me.FieldName = dlgField.GetFieldName
+                Else
+                    Me.BackColor = Color.Gray
+                    Return False
+                End If
+            End Using
 
             If Me.DesignMode = True Then
                 usrRTFEditor.Enabled = False
