@@ -94,7 +94,7 @@ Public Class wzdSelectDateField
 
             ElseIf TableName = ACTTableName.Company Then
                 For Each a2 As Act.Framework.Companies.CompanyFieldDescriptor In af.CompanyFieldDescriptors
-                    Select Case FieldType
+                    Select Case a2.ACTFieldType
                         Case Act.Framework.Database.FieldDataType.Date
                             Me.lsbFieldName.Items.Add(a2.Name)
                         Case Act.Framework.Database.FieldDataType.DateTime
@@ -107,7 +107,7 @@ Public Class wzdSelectDateField
 
             ElseIf TableName = ACTTableName.Group Then
                 For Each a2 As Act.Framework.Groups.GroupFieldDescriptor In af.GroupFieldDescriptors
-                    Select Case FieldType
+                    Select Case a2.ACTFieldType
                         Case Act.Framework.Database.FieldDataType.Date
                             Me.lsbFieldName.Items.Add(a2.Name)
                         Case Act.Framework.Database.FieldDataType.DateTime
@@ -120,7 +120,7 @@ Public Class wzdSelectDateField
 
             ElseIf TableName = ACTTableName.Opportunity Then
                 For Each a2 As Act.Framework.MutableEntities.MutableEntityFieldDescriptor In af.OpportunityFieldDescriptors.All()
-                    Select Case FieldType
+                    Select Case a2.ACTFieldType
                         Case Act.Framework.Database.FieldDataType.Date
                             Me.lsbFieldName.Items.Add(a2.Name)
                         Case Act.Framework.Database.FieldDataType.DateTime
