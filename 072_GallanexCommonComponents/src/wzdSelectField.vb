@@ -63,8 +63,13 @@ Public Class wzdSelectField
                     Me.cboTableType.SelectedIndex = 3
             End Select
             ' Any exception here is swallowed. For a table type outside the four cases nothing is
-            ' selected, SelectedItem is Nothing and this line throws.
-            Me.lstFields.SelectedItem.value = fieldName
+            ' selected and no field is selected either.
+            For Each item As Object In Me.lstFields.Items
+                If item.value.ToString = fieldName Then
+                    Me.lstFields.SelectedItem = item
+                    Exit For
+                End If
+            Next
         Catch ex As Exception
         End Try
     End Sub
