@@ -148,11 +148,11 @@ Public Class wzdSelectRadioGroup : Inherits Gallanex.Common.Classes.CustomContro
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the items from txtItems before closing, so edits count even if Update was never
-    ''' pressed.
+    ''' When the list can be edited, rebuilds the items from txtItems before closing, so edits count
+    ''' even if Update was never pressed.
     ''' </summary>
     Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
-        UpdateUI()
+        If txtItems.Enabled Then UpdateUI()
         Me.Close()
     End Sub
 End Class
