@@ -146,6 +146,7 @@ Public Class wzdSelectToggleField
 
         Catch ex As Exception
             Dim MyError As String = ""
+            MessageBox.Show(ex.Message, "frmSelectToggle:New", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         ' This runs after the table and fields are set up, so the sample starts as a copy of the
@@ -287,9 +288,9 @@ Public Class wzdSelectToggleField
 
     Private Sub ToggleSwitch1_Toggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleSwitch1.Toggled
         If (Me.ToggleSwitch1.IsOn) Then
-            Me.ToggleSwitch1.Properties.LookAndFeel.SkinMaskColor = Me.edtOffColor.Color
-        Else
             Me.ToggleSwitch1.Properties.LookAndFeel.SkinMaskColor = Me.edtOnColor.Color
+        Else
+            Me.ToggleSwitch1.Properties.LookAndFeel.SkinMaskColor = Me.edtOffColor.Color
         End If
     End Sub
 
