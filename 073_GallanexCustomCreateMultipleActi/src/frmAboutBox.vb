@@ -109,6 +109,7 @@ Public NotInheritable Class frmAboutBox
     End Sub
 
     Private Sub uiBtnCreateNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnCreateNow.Click
+        Dim frmProgress As frmProgressBarwithTitle = Nothing
         Try
             If Me.lstUsers.SelectedItems.Count < 1 Then
                 MessageBox.Show("You need to select at least one user!", "No user selected", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -127,7 +128,7 @@ Public NotInheritable Class frmAboutBox
 
             ' No is the default button, so pressing Enter does not start the run.
             If MessageBox.Show("Create " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " activities for " & Me.lstUsers.SelectedItems.Count.ToString & " selected users?", "Gallanex", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                Dim frmProgress As New frmProgressBarwithTitle
+                frmProgress = New frmProgressBarwithTitle
                 frmProgress.Text = "Creating activities"
                 frmProgress.Visible = True
                 frmProgress.ProgressBar1.Value = 0
@@ -188,6 +189,7 @@ Public NotInheritable Class frmAboutBox
                 MessageBox.Show("" & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " " & "activities created.", "Activities", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
+            If frmProgress IsNot Nothing Then frmProgress.Close()
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
