@@ -92,7 +92,7 @@ Public Class AssemblyInfoEx
     'description shows up in plugin manager
     Public ReadOnly Property ProductDescription() As String
         Get
-            Return "Stay informed with Smart Alerts."
+            Return "Stay informed with Smart Notes."
         End Get
     End Property
 
