@@ -30,6 +30,9 @@ Public Class frmRuleEdit
   <System.Runtime.InteropServices.DllImport("Gdi32.dll")> _
   Private Shared Function CreateRoundRectRgn(ByVal nLeftRect As Integer, ByVal nTopRect As Integer, ByVal nRightRect As Integer, ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
   End Function
+  <System.Runtime.InteropServices.DllImport("Gdi32.dll")> _
+  Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+  End Function
 
   Public Sub New(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal PreferencesSmartNotes As Preferences_SmartNotes, ByVal PreferencesImpact As Preferences_Impact, ByVal oDSSmartRules As dsSmartNoteRules, ByVal cRow As System.Data.DataRow)
     InitializeComponent()
@@ -224,7 +227,7 @@ Public Class frmRuleEdit
       If myFrmEmailNote.Width < 30 Then myFrmEmailNote.Width = 30
       If myFrmEmailNote.Height < 60 Then myFrmEmailNote.Height = 60
       ' If the region cannot be built, the note simply keeps square corners.
-      Try : myFrmEmailNote.Region = System.Drawing.Region.FromHrgn(CreateRoundRectRgn(0, 0, myFrmEmailNote.Width, myFrmEmailNote.Height, 5, 5)) : Catch ex As Exception : End Try
+      Try : Dim hrgn As IntPtr = CreateRoundRectRgn(0, 0, myFrmEmailNote.Width, myFrmEmailNote.Height, 5, 5) : myFrmEmailNote.Region = System.Drawing.Region.FromHrgn(hrgn) : DeleteObject(hrgn) : Catch ex As Exception : End Try
       myFrmEmailNote.Refresh()
     Catch ex As Exception
     End Try
@@ -242,9 +245,9 @@ Public Class frmRuleEdit
     End If
     If myFrmEmailNote.ShowDialog = Windows.Forms.DialogResult.OK Then
       ' This mapping mirrors the SetBounds call above, so a preview that is not moved returns the
-      ' same numbers. Change both places together.
-      Me.numTop.Value = myFrmEmailNote.Location.X
-      Me.numLeft.Value = myFrmEmailNote.Location.Y
+      ' same numbers. Change both places together. The position is kept within the boxes' range.
+      Me.numTop.Value = System.Math.Max(Me.numTop.Minimum, System.Math.Min(Me.numTop.Maximum, myFrmEmailNote.Location.X))
+      Me.numLeft.Value = System.Math.Max(Me.numLeft.Minimum, System.Math.Min(Me.numLeft.Maximum, myFrmEmailNote.Location.Y))
       Me.numHeight.Value = myFrmEmailNote.Height
       Me.numWidth.Value = myFrmEmailNote.Width
     End If

@@ -20,6 +20,7 @@ Public Class frmRuleEdit
     Private oDSSmartRules As Gallanex.Common.Classes.dsSmartNoteRules
     Private FirstTimeWarning As Boolean = True
     Private Declare Function CreateRoundRectRgn Lib "Gdi32.dll" (ByVal nLeftRect As Integer, ByVal nTopRect As Integer, ByVal nRightRect As Integer, ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
+    Private Declare Function DeleteObject Lib "Gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 #End Region
 
 #Region " Editor Events "
@@ -184,11 +185,11 @@ Public Class frmRuleEdit
                     ' the bare name shown in the list.
                     Me.lstQueriesContacts.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), False)
                 Else
-                    ' A file is checked when its full upper-cased name plus ";" appears in the
-                    ' upper-cased stored list. Example: "hot leads.qry" matches via "HOT
+                    ' A file is checked when its full upper-cased name wrapped in ";" appears in
+                    ' the upper-cased stored list. Example: "hot leads.qry" matches via ";HOT
                     ' LEADS.QRY;". Checks come from the stored value, so ticks made since the form
                     ' opened are reset by every refresh.
-                    Me.lstQueriesContacts.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), cRow("QryFilenames").ToString.ToUpper.Contains(fi.Name.Substring(0, fi.Name.Length).ToUpper + ";"))
+                    Me.lstQueriesContacts.Items.Add(fi.Name.Substring(0, fi.Name.Length - 4), cRow("QryFilenames").ToString.ToUpper.Contains(";" + fi.Name.Substring(0, fi.Name.Length).ToUpper + ";"))
                 End If
             Next
 
@@ -228,6 +229,7 @@ Public Class frmRuleEdit
                 ' The region spans the whole note with 5-pixel rounded corners.
                 Dim hrgn As IntPtr = CreateRoundRectRgn(0, 0, oNote.Width, oNote.Height, 5, 5)
                 oNote.Region = System.Drawing.Region.FromHrgn(hrgn)
+                DeleteObject(hrgn)
             Catch ex As Exception
             End Try
             oNote.Refresh()
@@ -248,13 +250,14 @@ Public Class frmRuleEdit
             oNote.Visible = False
         End If
         If oNote.ShowDialog = DialogResult.OK Then
-            ' These values must stay within 0 to 1200, the NumericUpDown range. A value outside
-            ' that range, such as a negative screen coordinate, raises an exception here.
-            Me.numTop.Value = oNote.Location.X
-            Me.numLeft.Value = oNote.Location.Y
+            ' The position is kept within the NumericUpDown range. Height and width must stay
+            ' within that range, or an exception is raised here.
+            Me.numTop.Value = System.Math.Max(Me.numTop.Minimum, System.Math.Min(Me.numTop.Maximum, oNote.Location.X))
+            Me.numLeft.Value = System.Math.Max(Me.numLeft.Minimum, System.Math.Min(Me.numLeft.Maximum, oNote.Location.Y))
             Me.numHeight.Value = oNote.Height
             Me.numWidth.Value = oNote.Width
         End If
+        oNote.Dispose()
 
     End Sub
 
@@ -339,29 +342,34 @@ Public Class frmRuleEdit
                     Case "CONTACTS"
                         ' The stream is closed before the query window opens, so the file is not
                         ' held while it is being edited.
-                        Dim filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".qry", System.IO.FileMode.Open)
-                        Dim LookupCriteria As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
-                        filStream.Close()
+                        Dim LookupCriteria As Act.Framework.Lookups.Criteria()
+                        Using filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".qry", System.IO.FileMode.Open)
+                            LookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
+                        End Using
                         Me.HostApplication.UILookupManager.ShowAdvancedQuery(LookupCriteria)
                     Case "COMPANIES"
-                        Dim filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".cry", System.IO.FileMode.Open)
-                        Dim LookupCriteria As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
-                        filStream.Close()
+                        Dim LookupCriteria As Act.Framework.Lookups.Criteria()
+                        Using filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".cry", System.IO.FileMode.Open)
+                            LookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
+                        End Using
                         Me.HostApplication.UILookupManager.ShowAdvancedCompanyQuery(LookupCriteria)
                     Case "GROUPS"
-                        Dim filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".gry", System.IO.FileMode.Open)
-                        Dim LookupCriteria As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
-                        filStream.Close()
+                        Dim LookupCriteria As Act.Framework.Lookups.Criteria()
+                        Using filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".gry", System.IO.FileMode.Open)
+                            LookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
+                        End Using
                         Me.HostApplication.UILookupManager.ShowAdvancedGroupQuery(LookupCriteria)
                     Case "OPPORTUNITIES"
-                        Dim filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".ory", System.IO.FileMode.Open)
-                        Dim LookupCriteria As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
-                        filStream.Close()
+                        Dim LookupCriteria As Act.Framework.Lookups.Criteria()
+                        Using filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".ory", System.IO.FileMode.Open)
+                            LookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
+                        End Using
                         Me.HostApplication.UILookupManager.ShowAdvancedOpportunityQuery(LookupCriteria)
                     Case Else
-                        Dim filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".qry", System.IO.FileMode.Open)
-                        Dim LookupCriteria As Act.Framework.Lookups.Criteria() = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
-                        filStream.Close()
+                        Dim LookupCriteria As Act.Framework.Lookups.Criteria()
+                        Using filStream As New IO.FileStream(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Queries\" + Me.lstQueriesContacts.SelectedItem.ToString + ".qry", System.IO.FileMode.Open)
+                            LookupCriteria = Me.HostFramework.Lookups.LoadLookupCriteria(filStream)
+                        End Using
                         Me.HostApplication.UILookupManager.ShowAdvancedQuery(LookupCriteria)
                 End Select
             Else
