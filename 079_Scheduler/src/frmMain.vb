@@ -126,7 +126,10 @@ Public Class frmMain
                 ' Ids are compared as strings. Every button with a matching id runs, in layout
                 ' order.
                 If button.Id.ToString = autorunID.ToString Then
-                    RunScriptInternalNoUI(button)
+                    Dim runErrors = RunScriptInternalNoUI(button)
+                    For Each runError As CodeDom.Compiler.CompilerError In runErrors
+                        logfile.Record(" AIStudio script error = " & runError.ToString)
+                    Next
                 End If
 
             Next button
@@ -138,9 +141,10 @@ Public Class frmMain
 
 
         Catch ex As Exception
-            ' Any exception, including a missing layout file, returns quietly to the constructor,
-            ' which then logs completion and ends the process.
-            Exit Sub
+            ' Any exception, including a missing layout file, is logged and the process is ended
+            ' without logging completion.
+            logfile.Record(" AIStudio run failed = " & ex.Message)
+            Process.GetCurrentProcess.Kill()
         End Try
     End Sub
     ''' <summary>
