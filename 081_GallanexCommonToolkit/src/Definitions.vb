@@ -16,6 +16,7 @@ Public Class Backup
                 bwBack.WorkerReportsProgress = False
                 bwBack.WorkerSupportsCancellation = False
                 AddHandler bwBack.DoWork, AddressOf BackupSettings
+                AddHandler bwBack.RunWorkerCompleted, AddressOf BackupSettingsCompleted
                 ' The framework travels as the worker argument, and BackupSettings reads it
                 ' back from e.Argument.
                 bwBack.RunWorkerAsync(HostFramework)
@@ -28,6 +29,13 @@ Public Class Backup
         Catch ex As Exception
             Throw ex
         End Try
+    End Sub
+
+    Private Shared Sub BackupSettingsCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        If e.Error IsNot Nothing Then
+            Gallanex.Common.Utilities.LogError.Write(e.Error, "BackupSettings")
+        End If
+        CType(sender, System.ComponentModel.BackgroundWorker).Dispose()
     End Sub
 
     ''' <summary>
