@@ -51,15 +51,15 @@ Public Class FormMacro
     End Sub
 
     ''' <summary>
-    ''' Runs every time the form gains focus, so the saved macro is reloaded and replayed on each
-    ''' activation.
+    ''' Runs every time the form gains focus, so the held macro (or the saved one when none is held)
+    ''' is replayed on each activation.
     ''' </summary>
     Private Sub Form1_Activated() Handles Me.Activated
         'Activates when the user clicks on our form.
         'Let's play back our macro here.
 
         'Load our existing macro.
-        oMacro = Recorder.LoadMacro("C:\Test.xml")
+        If oMacro Is Nothing Then oMacro = Recorder.LoadMacro("C:\Test.xml")
 
         'Is our macro null (i.e) did the user save it?
         Dim pValidMacro As Boolean = (Not oMacro Is Nothing)
