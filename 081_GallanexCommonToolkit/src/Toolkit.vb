@@ -59,6 +59,9 @@ Public Class Toolkit : Implements IPlugin
     Private Sub UnLoad() Implements Act.UI.IPlugin.OnUnLoad
 
         Try
+            RemoveHandler Toolkit.HostApplication.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
+            RemoveHandler Toolkit.HostApplication.AfterLogon, AddressOf ACTAPP_AfterLogon
+            RemoveHandler Toolkit.HostApplication.CurrentViewChanged, AddressOf Views.RaiseEventViewChangedACT
 
         Catch ex As System.Exception
 
