@@ -710,6 +710,8 @@ Public Class frmMain
                     End If 'We have rtf items to conver.
 
                 Catch ex As Exception
+                    ErrorCount = ErrorCount + 1
+                    SaveTextToFile("Converting " & tableName & " to ASCII failed: " & ex.Message, txtExportDirectory.Text & "\" & LogFileName)
                 End Try
             End If 'Convert to ASCII.
 
@@ -760,13 +762,14 @@ Public Class frmMain
     End Sub
 
     Private Sub ExportToCSV(ByVal dt As DataTable, ByVal strFileNameAndPath As String)
+        Dim stmWriter As StreamWriter = Nothing
         Try
             ' Call the OpenTextFile method on the StreamWriter to
             ' append a values to the file.
 
             ' http://msdn.microsoft.com/fr-fr/library/bb386884.aspx
 
-            Dim stmWriter As New StreamWriter(strFileNameAndPath, False, System.Text.Encoding.ASCII, 1000000)
+            stmWriter = New StreamWriter(strFileNameAndPath, False, New System.Text.UTF8Encoding(False), 1000000)
 
             Dim iColCount As Integer = dt.Columns.Count
 
@@ -868,6 +871,9 @@ Public Class frmMain
             SaveTextToFile("stack   : " & ex.StackTrace, txtExportDirectory.Text & "\" & LogFileName)
             SaveTextToFile("-------------------------------------------------------------", txtExportDirectory.Text & "\" & LogFileName)
             SaveTextToFile("", txtExportDirectory.Text & "\" & LogFileName)
+            If stmWriter IsNot Nothing Then
+                stmWriter.Close()
+            End If
         End Try
 
     End Sub
@@ -923,7 +929,8 @@ Public Class frmMain
         Dim m As Match = Regex.Match(rtf, removePictsAndObjects)
         While m.Success
             Dim braceCount As Integer = 1
-            For i As Integer = m.Index + 2 To rtf.Length
+            Dim removed As Boolean = False
+            For i As Integer = m.Index + 2 To rtf.Length - 1
                 If rtf(i) = "{"c Then
                     braceCount = braceCount + 1
                 ElseIf rtf(i) = "}"c Then
@@ -932,9 +939,13 @@ Public Class frmMain
 
                 If braceCount = 0 Then
                     rtf = rtf.Remove(m.Index, i - m.Index + 1)
+                    removed = True
                     Exit For
                 End If
             Next i
+            If Not removed Then
+                rtf = rtf.Remove(m.Index)
+            End If
             m = Regex.Match(rtf, removePictsAndObjects)
         End While
 
