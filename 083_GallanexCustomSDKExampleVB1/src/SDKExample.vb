@@ -77,9 +77,10 @@ Partial Public Class SDKExample
 
     Public Sub OpenAbout()
         Try
-            Dim frm As New frmAboutBox
-            ' Passing the host window as owner keeps the box modal over the main window.
-            frm.ShowDialog(HostApplication)
+            Using frm As New frmAboutBox
+                ' Passing the host window as owner keeps the box modal over the main window.
+                frm.ShowDialog(HostApplication)
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
@@ -126,7 +127,7 @@ Partial Public Class SDKExample
     ''' data entry experience for your users. If you determine you don't need the
     ''' handler, remember to remove it!</remarks>
     Private Sub AddGallanexDataEntryHandlers()
-        ' Removing first keeps a repeated logon from attaching the open and close handlers a
+        ' Removing first keeps a repeated logon from attaching the handlers a
         ' second time; RemoveHandler with no matching handler does nothing.
         RemoveGallanexDataEntryHandlers()
 
@@ -138,6 +139,7 @@ Partial Public Class SDKExample
 
     End Sub
     Private Sub RemoveGallanexDataEntryHandlers()
+        RemoveHandler frmSubEntityItemEditGallanex.CurrentFieldValidating, AddressOf ToolkitEvent_CurrentFieldValidating
         RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf ToolkitEvent_frmSubEntityItemEditGallanexClose
         RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf ToolkitEvent_frmSubEntityItemEditGallanexOpen
     End Sub
