@@ -139,9 +139,10 @@ Public Class Attendee
     Private Sub ACTAPP_BeforeLogoff(ByVal Sender As Object, ByVal e As System.EventArgs)
 
         Call Gallanex.Common.Classes.ACTAPPFunctions.RemoveMenuItem(Gallanex_URN_ViewName, ACTAPP)
-        ' Clearing the cache makes the next logon look up the enrollment entity again under that
-        ' database's saved name.
+        ' Clearing the cache makes the next logon look up the enrollment and attendance entities
+        ' again under that database's saved names.
         EntityManagerEnrollment = Nothing
+        EntityManagerAttendance = Nothing
 
     End Sub
 
@@ -245,6 +246,7 @@ Public Class Attendee
                 ctl.AddToolBarItem(AssemblyInfo.AsmName & EntityNameAttendance, "Mark Attendance", ButtonIcon)
             End If
         Catch ex As Exception
+            LogError.Write(ex, "Toolkit_CustomTabLoaded")
 
         End Try
     End Sub
@@ -320,6 +322,7 @@ Public Class Attendee
             End Select
 
         Catch ex As Exception
+            LogError.Write(ex, "Toolkit_EventCommandClick")
 
         End Try
     End Sub
@@ -328,10 +331,11 @@ Public Class Attendee
         Try
             Dim Form As New frmAboutBox
             Form.Show(ACTAPP)
-            ' Form.Show is modeless, so the cached manager is cleared right away, not when the box
+            ' Form.Show is modeless, so the cached managers are cleared right away, not when the box
             ' closes. The next access looks up the entity again under whatever name is saved by
             ' then.
             EntityManagerEnrollment = Nothing
+            EntityManagerAttendance = Nothing
         Catch ex As Exception
             LogError.Write(ex, "OpenAbout")
         End Try
