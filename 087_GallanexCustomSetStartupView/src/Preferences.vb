@@ -202,7 +202,7 @@ Public Class Preferences
 
                 row = oDataSetConfig.Tables(ConfigTableName).NewRow()
 
-                row.Item("PreferenceName") = AttributeName
+                row.Item("PreferenceName") = AttributeName.Trim()
                 row.Item("PreferenceValue") = Value
 
                 oDataSetConfig.Tables(0).Rows.Add(row)
