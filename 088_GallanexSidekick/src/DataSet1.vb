@@ -296,7 +296,7 @@ Namespace DataSet1TableAdapters
                 "_CREATOR, ZennoZa2008.dbo.Issues.LAST_EDITED_BY, ZennoZa2008.dbo.Issues.RECORD_MANAGER, " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "                         ZennoZa2008.dbo.C" & _
                 "ONTACT.CREATE_DATE AS Expr1" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "FROM            ZennoZa2008.dbo.Issues, ZennoZa2008.dbo.CONT" & _
                 "ACT_ISSUES, ZennoZa2008.dbo.CONTACT" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "WHERE        (Issues.IssuesID = CONTACT_ISSUES.Issues" & _
-                "ID) AND (CONTACT_ISSUES.CONTACTID = CONTACT.CONTACTID)" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "ORDER BY [CONTACT.CREATE_DATE] DESC"
+                "ID) AND (CONTACT_ISSUES.CONTACTID = CONTACT.CONTACTID)" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "ORDER BY [CONTACT].[CREATE_DATE] DESC"
             CType(Me._commandCollection(0), Global.System.Data.OleDb.OleDbCommand).CommandType = Global.System.Data.CommandType.Text
         End Sub
 
