@@ -33,9 +33,9 @@ ByVal e As System.EventArgs) Handles SplitContainer1.DoubleClick, pbPulldown.Dou
 
                 ' A zero offset leaves the distance unchanged, so no assignment is made.
                 If SplitContainer1.SplitterDistance <> e.Location.Y + SplitContainer1.SplitterDistance Then
-                    ' A pointer above the handle pins the splitter at 0, which Panel1MinSize of 0
+                    ' A pointer above the container's top pins the splitter at 0, which Panel1MinSize of 0
                     ' permits.
-                    If e.Location.Y < 0 Then
+                    If e.Location.Y + SplitContainer1.SplitterDistance < 0 Then
                         SplitContainer1.SplitterDistance = 0
                     Else
                         SplitContainer1.SplitterDistance = e.Location.Y + SplitContainer1.SplitterDistance
@@ -43,7 +43,7 @@ ByVal e As System.EventArgs) Handles SplitContainer1.DoubleClick, pbPulldown.Dou
                 End If
             Else
                 If SplitContainer1.SplitterDistance <> e.Location.X + SplitContainer1.SplitterDistance Then
-                    If e.Location.X < 0 Then
+                    If e.Location.X + SplitContainer1.SplitterDistance < 0 Then
                         SplitContainer1.SplitterDistance = 0
                     Else
                         SplitContainer1.SplitterDistance = e.Location.X + SplitContainer1.SplitterDistance
