@@ -66,6 +66,7 @@ Partial Public Class frmSidekick
                     Dim oFrm As New Gallanex.Common.Views.frmActivityAlarms(Nothing, Me.HostFramework, oActivityList, Nothing, oPref)
                     ' Modal, so this handler does not return until the alarm window is closed.
                     oFrm.ShowDialog()
+                    oFrm.Dispose()
                 End If
             End If
         Catch ex As Exception
@@ -484,6 +485,7 @@ Partial Public Class frmSidekick
         ' bottom edges fall outside, so only the right edge draws, as a grey separator at x =
         ' Width - 1.
         g.DrawRectangle(_SEPCOL, New Rectangle(-1, -1, uipNavigator.Width, uipNavigator.Height + 3))
+        _SEPCOL.Dispose()
     End Sub
 #End Region
 
