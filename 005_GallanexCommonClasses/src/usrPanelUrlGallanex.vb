@@ -12,7 +12,7 @@ Public Class usrPanelUrlGallanex
     Dim _PanelHelpURL As String = "https://www.support.example/Support/"
     Dim _PanelHelpPageID As String = "?pageid="
     Dim _PanelTitleHover As String = String.Empty
-    Dim _PanelTooltip As String = "Use this button to open the help video"
+    Dim _PanelTooltip As String = String.Empty
     Dim _PanelTitle As String = String.Empty
     Dim _PanelShowTitle As Boolean = True
     Dim _PanelHotTrack As Boolean = False
@@ -136,7 +136,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute("Panel Title")>
+    <System.ComponentModel.DefaultValueAttribute("")>
     Public Property PanelTitle() As String
         Get
             Return Me._PanelTitle
@@ -218,9 +218,7 @@ Public Class usrPanelUrlGallanex
             ' the fallback text and footer for that button.
             Select Case sender.name
                 Case "llPlayVideo"
-                    ' The fallback text applies only after PanelTooltip is set to empty,
-                    ' because the field starts with text. Until then both buttons show the
-                    ' same tip text.
+                    ' The fallback text applies while PanelTooltip is empty, its default.
                     If st.Text = String.Empty Then st.Text = "Use this button to open a short help video called a 'Snapinar.'"
                     st.FooterText = "Click the button to play"
                     ' The image keys must match the names given by SetKeyName in

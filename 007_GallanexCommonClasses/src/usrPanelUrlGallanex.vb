@@ -18,7 +18,7 @@ Public Class usrPanelUrlGallanex
     Private _PanelHelpPageID As String = "?pageid="
 
     Private _PanelTitleHover As String = String.Empty
-    Private _PanelTooltip As String = "Use this button to open the help video"
+    Private _PanelTooltip As String = String.Empty
     Private _PanelTitle As String = String.Empty
 
     Private _PanelShowTitle As Boolean = True
@@ -58,7 +58,7 @@ Public Class usrPanelUrlGallanex
         End Set
     End Property
 
-    <ComponentModel.DefaultValue("Panel Title"), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelTitle() As String
+    <ComponentModel.DefaultValue(""), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelTitle() As String
         Get
             Return _PanelTitle
         End Get
@@ -132,8 +132,7 @@ Public Class usrPanelUrlGallanex
                 ' Renaming either label drops its default text and footer.
                 Select Case sender.name
                     Case "llPlayVideo"
-                        ' Falls back only when PanelTooltip was set to empty, since its field
-                        ' starts non-empty.
+                        ' Falls back while PanelTooltip is empty, its default.
                         If (.Text = String.Empty) Then
                             .Text = "Use this button to open a short help video called a 'Snapinar.'"
                         End If

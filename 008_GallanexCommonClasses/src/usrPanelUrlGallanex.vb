@@ -22,7 +22,7 @@ Public Class usrPanelUrlGallanex
     Private _PanelHelpURL As String = "http://help.example/HelpConsole2014/Impact/"
     Private _PanelHelpPageID As String = "?pageid="
     Private _PanelTitleHover As String = String.Empty
-    Private _PanelTooltip As String = "Use this button to open the help video"
+    Private _PanelTooltip As String = String.Empty
     Private _PanelTitle As String = String.Empty
     Private _PanelShowTitle As Boolean = True
     Private _PanelHotTrack As Boolean = False
@@ -121,7 +121,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")> _
     <System.ComponentModel.Browsable(True)> _
-    <DefaultValue("Panel Title")> _
+    <DefaultValue("")> _
     Public Property [PanelTitle]() As String
         Get
             Return Me._PanelTitle

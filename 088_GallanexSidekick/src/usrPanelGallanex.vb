@@ -16,7 +16,7 @@ Public Class usrPanelGallanex
     Private _PanelHelpURL As String = "http://help.example/HelpConsole2008/Suite/default.aspx"
     Private _PanelHelpPageID As String = "?pageid="
     Private _PanelTitleHover As String = String.Empty
-    Private _PanelTooltip As String = "Use this button to open the help video"
+    Private _PanelTooltip As String = String.Empty
     Private _PanelTitle As String = String.Empty
     Private _PanelShowTitle As Boolean = True
     Private _PanelShowHelp As Boolean = True
@@ -49,7 +49,7 @@ Public Class usrPanelGallanex
             _PanelShowTitle = value
         End Set
     End Property
-    <DefaultValue("Panel Title"), Browsable(True)> _
+    <DefaultValue(""), Browsable(True)> _
     Public Property PanelTitle() As String
         Get
             Return _PanelTitle
