@@ -2324,7 +2324,7 @@ Public Class cSharpEvalProvider
                         For Each er As System.CodeDom.Compiler.CompilerError In results.Errors
                             If er.ErrorText <> "Unreachable code detected" AndAlso
                                 Not er.ErrorText.Contains("you may need to supply runtime policy") Then
-                                sErrorMessage += "Line: " & (er.Line - 35).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
+                                sErrorMessage += "Line: " & (er.Line - 37).ToString & vbCr & er.ErrorText.Replace("dValuate.EvalRunTime.", "") & vbCr & vbCr
                             End If
                             iCount += 1
                             If iCount = 10 Then
