@@ -32,11 +32,11 @@ Public Class CreateNoteEventArgs
         Me.NoteText = NoteText
     End Sub
     Public Sub New(ByVal OpenNote As Boolean, ByVal NoteText As String)
-        Me.OpenNote = True
+        Me.OpenNote = OpenNote
         Me.NoteText = NoteText
     End Sub
     ''' <summary>
-    ''' The only overload that stores every argument, including the OpenNote passed in.
+    ''' The only overload that stores every argument.
     ''' </summary>
     Public Sub New(ByVal OpenNote As Boolean, ByVal NoteText As String, ByVal FooterText As String, ByVal Secondstillfade As Integer, ByVal Top As Integer, ByVal Left As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal BackColor As System.Drawing.Color, ByVal BackColorGradient As System.Drawing.Color)
         Me.OpenNote = OpenNote

@@ -1948,7 +1948,7 @@ Public Class SmartNotesLicense
 
                             ' Dates are turned into a whole-day count from the fixed base date. An
                             ' empty value gives 0.
-                            NEWUSDate = DateDiff("d", New Date(1753, 1, 1), Date.Parse(con.Value1.ToString))
+                            NEWUSDate = DateDiff("d", New Date(1900, 1, 1), Date.Parse(con.Value1.ToString))
                         End If
 
                         ' For date fields, starts-with, ends-with, contains and equals all become
@@ -2387,10 +2387,10 @@ Public Class SmartNotesLicense
     End Sub
 
     ''' <summary>
-    ''' OpenNote is not passed on. The event uses default CreateNoteEventArgs.
+    ''' OpenNote is passed on; the other arguments keep their defaults.
     ''' </summary>
     Public Shared Sub CreateNote(ByVal OpenNote As Boolean)
-        RaiseEvent AddNote(New CreateNoteEventArgs)
+        RaiseEvent AddNote(New CreateNoteEventArgs(OpenNote, Nothing))
     End Sub
 
     Public Shared Sub CreateNote(ByVal OpenNote As Boolean, ByVal NoteText As String)
@@ -2646,7 +2646,7 @@ Public Class SmartNotesLicense
         strmwtr.WriteLine(LogString)
         strmwtr.Close()
 
-        Debugger.Break()
+        If Debugger.IsAttached Then Debugger.Break()
 
     End Sub
 

@@ -26,7 +26,7 @@ Public Class SmartNotesLicense
 
     Public Shared Event CreateNoteEvent As CreateNoteEventHandler
     Public Shared Sub CreateNote(ByVal OpenNote As Boolean)
-        RaiseEvent AddNote(New Gallanex.Common.Classes.CreateNoteEventArgs)
+        RaiseEvent AddNote(New Gallanex.Common.Classes.CreateNoteEventArgs(OpenNote, Nothing))
     End Sub
     Public Shared Sub CreateNote(ByVal OpenNote As Boolean, ByVal NoteText As String)
         RaiseEvent AddNote(New Gallanex.Common.Classes.CreateNoteEventArgs(OpenNote, NoteText))
@@ -1135,7 +1135,7 @@ Public Class SmartNotesLicense
                     If itemValue Then
                         Dim month As Long = 0
                         If Not con.Value1 Is Nothing AndAlso con.Value1.ToString <> "" Then
-                            month = DateDiff("d", #1/1/1753#, Date.Parse(con.Value1.ToString))
+                            month = DateDiff("d", #1/1/1900#, Date.Parse(con.Value1.ToString))
                         End If
 
                         If con.ConditionOperator = Janus.Data.ConditionOperator.BeginsWith Or _
@@ -1600,7 +1600,7 @@ Public Class SmartNotesLicense
         sReader.BaseStream.Seek(0, IO.SeekOrigin.End)
         sReader.WriteLine((LogString))
         sReader.Close()
-        System.Diagnostics.Debugger.Break()
+        If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
     End Sub
 
     Friend Enum Mode As Integer
