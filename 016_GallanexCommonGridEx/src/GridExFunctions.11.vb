@@ -76,7 +76,8 @@ Partial Public Class GridExFunctions
                                 ' NextCol(ColSpan) has already moved past the rest of its row.
                                 If gx = 0 OrElse gColumn IsNot cSet(r, gx - 1) Then
                                     ' A position covered from the row above moves the cursor past
-                                    ' its ColSpan cells, so later columns stay aligned under their
+                                    ' its ColSpan cells (and the group indent cells where it is the
+                                    ' row's first), so later columns stay aligned under their
                                     ' headers.
                                     If r = 0 OrElse gColumn IsNot cSet(r - 1, gx) Then
                                         If xFirst Then
@@ -94,7 +95,8 @@ Partial Public Class GridExFunctions
                                         End If
                                         xFirst = False
                                     Else
-                                        xcell.NextCol(gColumn.ColSpan)
+                                        xcell.NextCol(gColumn.ColSpan + IIf(xFirst, gColumn.Table.Groups.Count, 0))
+                                        xFirst = False
                                     End If
                                 End If
                             Next
@@ -241,7 +243,8 @@ Partial Public Class GridExFunctions
                                                         End If
                                                         xFirst = False
                                                     Else
-                                                        xcell.NextCol(gColumn.ColSpan)
+                                                        xcell.NextCol(gColumn.ColSpan + IIf(xFirst, gColumn.Table.Groups.Count, 0))
+                                                        xFirst = False
                                                     End If
                                                 End If
                                             Next

@@ -462,8 +462,9 @@ Partial Public Class GridExFunctions
                                     ' both its left and upper neighbour. A cell repeating its
                                     ' left neighbour adds no step, because the earlier
                                     ' NextCol(cm.ColSpan) already moved past it. A cell
-                                    ' repeating the one above moves cm.ColSpan columns, stepping over
-                                    ' the block merged down from the set row above.
+                                    ' repeating the one above moves cm.ColSpan columns (plus the
+                                    ' group indent columns when it is the row's first), stepping
+                                    ' over the block merged down from the set row above.
                                     If cn = 0 OrElse cm IsNot d(rn, cn - 1) Then
                                         If rn = 0 OrElse cm IsNot d(rn - 1, cn) Then
 
@@ -490,7 +491,8 @@ Partial Public Class GridExFunctions
                                             End If
                                             s = False
                                         Else
-                                            .NextCol(cm.ColSpan)
+                                            .NextCol(cm.ColSpan + IIf(s, cm.Table.Groups.Count, 0))
+                                            s = False
                                         End If
                                     End If
                                 Next cn
@@ -668,7 +670,8 @@ Partial Public Class GridExFunctions
                                                             End If
                                                             s = False
                                                         Else
-                                                            .NextCol(cm.ColSpan)
+                                                            .NextCol(cm.ColSpan + IIf(s, cm.Table.Groups.Count, 0))
+                                                            s = False
                                                         End If
                                                     End If
                                                 Next cn

@@ -293,7 +293,8 @@ Partial Public Class GridExFunctions
                                     ' Only the column's top row writes the merged block,
                                     ' ColSpan columns wide and RowSpan rows tall. In a later
                                     ' row the cell is already inside that merge, so nothing is
-                                    ' written and the cursor moves past its ColSpan columns.
+                                    ' written and the cursor moves past its ColSpan columns,
+                                    ' and past the group indent columns where it was first.
                                     If r2 = 0 OrElse col IsNot cs(r2 - 1, c2) Then
                                         If FirstIteration Then
                                             GetHeaderStyle(col, xWorksheet.Range(xcl.Cell, xcl.GetRange(col.Table.Groups.Count + col.ColSpan, col.RowSpan)), FirstIteration)
@@ -305,7 +306,8 @@ Partial Public Class GridExFunctions
                                         End If
                                         FirstIteration = False
                                     Else
-                                        xcl.NextCol(col.ColSpan)
+                                        xcl.NextCol(col.ColSpan + IIf(FirstIteration, col.Table.Groups.Count, 0))
+                                        FirstIteration = False
                                     End If
                                 End If
                             Next
@@ -467,7 +469,8 @@ Partial Public Class GridExFunctions
                                                         End If
                                                         FirstIteration = False
                                                     Else
-                                                        xcl.NextCol(col.ColSpan)
+                                                        xcl.NextCol(col.ColSpan + IIf(FirstIteration, col.Table.Groups.Count, 0))
+                                                        FirstIteration = False
                                                     End If
                                                 End If
                                             Next
