@@ -309,11 +309,11 @@ Partial Public Class GridExFunctions
             xRange.Font.Color = RGB(.ForeColor.R, .ForeColor.G, .ForeColor.B)
 
             ' These flags can only be switched on. A False style never clears bold, italic and so
-            ' on that the range already has.
-            If .FontBold Then xRange.Font.Bold = True
-            If .FontItalic Then xRange.Font.Italic = True
-            If .FontStrikeout Then xRange.Font.Strikethrough = True
-            If .FontUnderline Then xRange.Font.Underline = True
+            ' on that the range already has, nor switches them on.
+            If .FontBold AndAlso .FontBold <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Bold = True
+            If .FontItalic AndAlso .FontItalic <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Italic = True
+            If .FontStrikeout AndAlso .FontStrikeout <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Strikethrough = True
+            If .FontUnderline AndAlso .FontUnderline <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Underline = True
 
             xRange.Font.Name = .FontName
             xRange.Font.Size = .FontSize

@@ -54,11 +54,11 @@ Partial Public Class GridExFunctions
         xRange.Interior.Color = RGB(RetStyle.BackColor.R, RetStyle.BackColor.G, RetStyle.BackColor.B)
         xRange.Font.Color = RGB(RetStyle.ForeColor.R, RetStyle.ForeColor.G, RetStyle.ForeColor.B)
         ' Flags are only switched on, never off, so a False style keeps whatever the range
-        ' already has.
-        If RetStyle.FontBold Then xRange.Font.Bold = True
-        If RetStyle.FontItalic Then xRange.Font.Italic = True
-        If RetStyle.FontStrikeout Then xRange.Font.Strikethrough = True
-        If RetStyle.FontUnderline Then xRange.Font.Underline = True
+        ' already has and switches nothing on.
+        If RetStyle.FontBold AndAlso RetStyle.FontBold <> TriState.False Then xRange.Font.Bold = True
+        If RetStyle.FontItalic AndAlso RetStyle.FontItalic <> TriState.False Then xRange.Font.Italic = True
+        If RetStyle.FontStrikeout AndAlso RetStyle.FontStrikeout <> TriState.False Then xRange.Font.Strikethrough = True
+        If RetStyle.FontUnderline AndAlso RetStyle.FontUnderline <> TriState.False Then xRange.Font.Underline = True
         xRange.Font.Name = RetStyle.FontName
         xRange.Font.Size = RetStyle.FontSize
 

@@ -192,11 +192,12 @@ Partial Public Class GridExFunctions
         xRange.Interior.Color = RGB(RetStyle.BackColor.R, RetStyle.BackColor.G, RetStyle.BackColor.B)
         xRange.Font.Color = RGB(RetStyle.ForeColor.R, RetStyle.ForeColor.G, RetStyle.ForeColor.B)
 
-        ' Decorations are only switched on, never off, so the range keeps any it already had.
-        If RetStyle.FontBold <> 0 Then xRange.Font.Bold = True
-        If RetStyle.FontItalic <> 0 Then xRange.Font.Italic = True
-        If RetStyle.FontStrikeout <> 0 Then xRange.Font.Strikethrough = True
-        If RetStyle.FontUnderline <> 0 Then xRange.Font.Underline = True
+        ' Decorations are only switched on, never off, so the range keeps any it already had. An
+        ' explicit False does not switch one on.
+        If RetStyle.FontBold <> 0 AndAlso RetStyle.FontBold <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Bold = True
+        If RetStyle.FontItalic <> 0 AndAlso RetStyle.FontItalic <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Italic = True
+        If RetStyle.FontStrikeout <> 0 AndAlso RetStyle.FontStrikeout <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Strikethrough = True
+        If RetStyle.FontUnderline <> 0 AndAlso RetStyle.FontUnderline <> Janus.Windows.GridEX.TriState.False Then xRange.Font.Underline = True
         xRange.Font.Name = RetStyle.FontName
         xRange.Font.Size = RetStyle.FontSize
 
@@ -481,6 +482,7 @@ Partial Public Class GridExFunctions
                         r.Expanded = False
                     End If
                 End If
+                SetGroupStates(level - 1, state, r.GetChildRows())
             Next
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SetGroupStates")
