@@ -297,9 +297,9 @@ Partial Public Class GridExFunctions
 
             ' An existing column is looked up by its DataMember-based key first, then by its
             ' AliasName-based key. A new column is only created when neither is found, and it
-            ' takes the alias-based key.
+            ' takes the alias-based key, or the DataMember-based one when there is no alias.
             column = GridEx.RootTable.Columns.Item(strColumnName)
-            If column Is Nothing Then
+            If column Is Nothing AndAlso Not String.IsNullOrEmpty(AliasName) Then
                 If Gallanex.Common.Utilities.Strings.ProperCase(AliasName).ToUpper.StartsWith(Entityname.ToUpper & " ") Then
                     strColumnName = Gallanex.Common.Utilities.Strings.ProperCase(AliasName)
                 Else

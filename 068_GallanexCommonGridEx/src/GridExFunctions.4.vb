@@ -37,7 +37,8 @@ Dim strKey As String = String.Empty
 
 
 ' The key comes from DataMember when it already starts with Entityname and a
-' space. Otherwise it is Entityname, a space and AliasName. For example,
+' space. Otherwise it is Entityname, a space and AliasName, or DataMember when
+' no AliasName is supplied. For example,
 ' Entityname "Contact" with DataMember "Contact Phone" gives "Contact Phone",
 ' while DataMember "Phone" with AliasName "PHONE1" gives "Contact PHONE1". A
 ' Nothing DataMember or Entityname throws here, and the Catch below makes the
@@ -45,7 +46,7 @@ Dim strKey As String = String.Empty
 If DataMember.ToUpper.StartsWith(Entityname.ToUpper & " ") = True Then
 	strKey = DataMember
 Else
-	strKey = Entityname & " " & AliasName
+	strKey = Entityname & " " & CStr(IIf(String.IsNullOrEmpty(AliasName) And Entityname <> "", DataMember, AliasName))
 End If
 
 ' This only triggers when Entityname and AliasName are both empty or Nothing,
