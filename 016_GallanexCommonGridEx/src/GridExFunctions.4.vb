@@ -139,7 +139,7 @@ Partial Public Class GridExFunctions
                                         theRow.Item("fieldvalue") = section.section.ToString.Trim
                                     End If
 
-                                ElseIf section.section.ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
+                                ElseIf section.section.ToString.Trim.ToUpper = "EMPTY" Or section.section.ToString.Trim.ToUpper = "!EMPTY" Then
                                     If section.section.ToString.ToUpper.IndexOf("!EMPTY") <> -1 Then
                                         theRow.Item("operator") = "15"
 
@@ -230,6 +230,7 @@ Partial Public Class GridExFunctions
                     End If
 
                 End If
+                Dim prevValue As String = curValue
 
 
                 'Declare temp variables used for loading and handling filters
@@ -250,6 +251,7 @@ Partial Public Class GridExFunctions
                                 tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, tempOperator, DateTime.Parse(CStr(rowCheck.Item("fieldvalue"))), DateTime.Parse(CStr(rowCheck.Item("fieldvalue2"))))
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         Case Else
                             tempCondition = New Janus.Windows.GridEX.GridEXFilterCondition(tempCol, tempOperator, rowCheck.Item("fieldvalue"), rowCheck.Item("fieldvalue2"))
@@ -288,6 +290,7 @@ Partial Public Class GridExFunctions
                                 End If
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         Case "CheckBox"
                             ' Any other text builds a condition from a true/false test, and
@@ -380,6 +383,11 @@ Partial Public Class GridExFunctions
                             curValue = rowCheck.Item("fieldvalue")
                         End If
                 End Select
+                ' The codes above that write only their own value join it to the list's earlier
+                ' values.
+                If rowCheck.Item("operatorCondition") = "OR" AndAlso prevValue <> String.Empty AndAlso CInt(rowCheck.Item("operator")) <= 9 AndAlso CInt(rowCheck.Item("operator")) <> 8 Then
+                    curValue = prevValue + "," + curValue
+                End If
 
                 ' This is set before every SetValue, which writes the rebuilt text back into
                 ' this column's filter cell.

@@ -147,7 +147,7 @@ Partial Public Class GridExFunctions
                                         mRow("operator") = "12"
                                         mRow("fieldvalue") = oEntry.section.ToString.Trim
                                     End If
-                                ElseIf oEntry.section.ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
+                                ElseIf oEntry.section.ToString.Trim.ToUpper = "EMPTY" Or oEntry.section.ToString.Trim.ToUpper = "!EMPTY" Then
                                     'Empty
                                     If oEntry.section.ToString.ToUpper.IndexOf("!EMPTY") <> -1 Then
                                         'Not Empty
@@ -215,6 +215,7 @@ Partial Public Class GridExFunctions
                             flt_Condition.AddCondition(LogicalOperator.And, orGroup)
                         End If
                     End If
+                    Dim prevCompare As String = fltrCompare
 
                     Dim col As New GridEXColumn
                     Dim op As ConditionOperator
@@ -232,11 +233,11 @@ Partial Public Class GridExFunctions
                         sEditType = mRow("EditType").ToString
                         If sEditType = "CalendarCombo" Then
                             Try
-                                ' If parsing fails, cond stays the empty condition created above,
-                                ' and it is still added below.
+                                ' If parsing fails, the message is shown and no filter is applied.
                                 cond = New GridEXFilterCondition(col, op, Date.Parse(mRow("fieldvalue")), Date.Parse(mRow("fieldvalue2")))
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         Else
                             cond = New GridEXFilterCondition(col, op, mRow("fieldvalue"), mRow("fieldvalue2"))
@@ -273,6 +274,7 @@ Partial Public Class GridExFunctions
                                 End If
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         ElseIf sEditType = "CheckBox" Then
                             ' Text other than TRUE, FALSE, NULL or NOTNULL keeps this result,
@@ -357,6 +359,11 @@ Partial Public Class GridExFunctions
                                 fltrCompare = CStr(mRow("fieldvalue"))
                             End If
                     End Select
+                    ' The codes above that write only their own value join it to the list's
+                    ' earlier values.
+                    If mRow("operatorCondition") = "OR" AndAlso prevCompare <> String.Empty AndAlso CInt(mRow("operator")) <= 9 AndAlso CInt(mRow("operator")) <> 8 Then
+                        fltrCompare = prevCompare + "," + fltrCompare
+                    End If
 
                     ' Positions on the filter row, so that SetValue rewrites the lookup cell of
                     ' this column with the normalized text.

@@ -110,7 +110,7 @@ Partial Public Class GridExFunctions
                                     mRow.Item("fieldvalue") = token.section.ToString.Trim
                                 End If
                                 'check for word Empty
-                            ElseIf token.section.ToString.ToUpper.IndexOf("EMPTY") <> -1 Then
+                            ElseIf token.section.ToString.Trim.ToUpper = "EMPTY" Or token.section.ToString.Trim.ToUpper = "!EMPTY" Then
                                 If token.section.ToString.ToUpper.IndexOf("!EMPTY") <> -1 Then
                                     mRow.Item("operator") = "15"
                                     mRow.Item("fieldvalue") = token.section.ToString.Trim
@@ -174,6 +174,7 @@ Partial Public Class GridExFunctions
                         groupCondition.AddCondition(Janus.Windows.GridEX.LogicalOperator.And, orGroup)
                     End If
                 End If
+                Dim prevCond As String = cond
 
                 Dim column As New GridEXColumn
                 Dim op As Janus.Windows.GridEX.ConditionOperator = Nothing
@@ -187,11 +188,11 @@ Partial Public Class GridExFunctions
                     Select Case row.Item("EditType").ToString
                         Case "CalendarCombo"
                             Try
-                                ' On a bad date the message is shown, and the empty condition
-                                ' created above is still added to the group.
+                                ' On a bad date the message is shown and no filter is applied.
                                 filterCondition_v2 = New GridEXFilterCondition(column, op, Date.Parse(row.Item("fieldvalue")), Date.Parse(row.Item("fieldvalue2")))
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v11", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         Case Else
                             filterCondition_v2 = New GridEXFilterCondition(column, op, row.Item("fieldvalue"), row.Item("fieldvalue2"))
@@ -226,6 +227,7 @@ Partial Public Class GridExFunctions
                                 End If
                             Catch ex As Exception
                                 MessageBox.Show("Bad date format. Could not filter at this time. Please enter a different date.", "Gallanex.UI.Impact.v11", MessageBoxButtons.OK)
+                                Exit Sub
                             End Try
                         Case "CheckBox"
                             ' Any value other than TRUE compares as False. The Select below
@@ -311,6 +313,11 @@ Partial Public Class GridExFunctions
                             cond = row.Item("fieldvalue")
                         End If
                 End Select
+                ' The codes above that write only their own value join it to the list's earlier
+                ' values.
+                If row.Item("operatorCondition") = "OR" AndAlso prevCond <> String.Empty AndAlso CInt(row.Item("operator")) <= 9 AndAlso CInt(row.Item("operator")) <> 8 Then
+                    cond = prevCond + "," + cond
+                End If
                 ' SetValue writes to the current row, so the position is moved before the rebuilt
                 ' text is written into the column's cell.
                 mGrid.Row = -2
