@@ -111,7 +111,7 @@ Partial Public Class GridExFunctions
             ' The target column is only applied for RuleType 0; "All Columns" leaves
             ' TargetColumn unset.
             If RuleType = 0 AndAlso Not (cRow("TargetColumn") Is DBNull.Value) Then
-                If (Not (cRow("TargetColumn") = "All Columns")) Then E1FormatCondition.TargetColumn = m_grid.RootTable.Columns.Item(cRow("TargetColumn"))
+                If (Not (cRow("TargetColumn") = "All Columns")) AndAlso Not m_grid.RootTable Is Nothing Then E1FormatCondition.TargetColumn = m_grid.RootTable.Columns.Item(cRow("TargetColumn"))
             End If
             If Not (cRow("FilterType") Is DBNull.Value) Then
                 ' For BOOLEAN, Value2 keeps the stored text and Value1 gets the operand: False
