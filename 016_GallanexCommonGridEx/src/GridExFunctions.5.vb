@@ -177,11 +177,11 @@ Partial Public Class GridExFunctions
 			If tmpFormatConditions.Column IsNot Nothing Then
 				If cRow("FilterType") IsNot DBNull.Value AndAlso cRow("FilterType").ToUpper() = "BOOLEAN" Then
 					Select Case cRow("Value2")
-						Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, cRow("ConditionOperator"), True))
-						Case "Is FALSE", "IsNot FALSE" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, cRow("ConditionOperator"), False))
+						Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, tmpFormatConditions.ConditionOperator, True))
+						Case "Is FALSE", "IsNot FALSE" : FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, tmpFormatConditions.ConditionOperator, False))
 					End Select
 				Else
-					FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, cRow("ConditionOperator"), tmpFormatConditions.Value1))
+					FilterCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(tmpFormatConditions.Column, tmpFormatConditions.ConditionOperator, tmpFormatConditions.Value1))
 				End If
 			End If
 
@@ -192,7 +192,7 @@ Partial Public Class GridExFunctions
 			' An exception whose message starts with this text makes the function return Nothing
 			' instead of throwing. Any other failure is rethrown wrapped, with "GridExBase" as the
 			' message.
-			If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+			If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
 			Else
 				Dim oNewFilterConditions As New myGridEXFormatCondition(Color.Black)
 				Throw New Exception("GridExBase", ex)

@@ -292,9 +292,9 @@ Partial Public Class GridExFunctions
         Catch ex As Exception
             ' An error whose message starts with the framework's out-of-range text makes the
             ' method return Nothing, so the caller gets no rule. Every other error is wrapped as
-            ' "GridExBase" and rethrown. The test compares message text, so it matches only where
-            ' .NET reports that message in English.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            ' "GridExBase" and rethrown. The test compares message text, in English or as the
+            ' runtime words it.
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
             Else
                 GridExBaseCon = New myGridEXFormatCondition(Color.Black)
                 Throw New Exception("GridExBase", ex)
@@ -339,7 +339,7 @@ Partial Public Class GridExFunctions
         Catch ex As Exception
             ' Errors with the out-of-range message fall through to Return Nothing; all others are
             ' wrapped and rethrown.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 ' Ignore this error
             Else
                 GridExBaseConACT = New myGridEXFormatCondition(Color.Black)

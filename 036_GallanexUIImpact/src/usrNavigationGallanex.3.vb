@@ -266,7 +266,7 @@ Partial Public Class usrNavigationGallanex
 
         Catch ex As System.Exception
             ' Out-of-range errors are ignored without logging, and all others are logged.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
 
             Else
                 Dim tFormatCondition As New Gallanex.Common.GridEx.GridExFunctions.myGridEXFormatCondition(Color.Black)

@@ -198,7 +198,7 @@ Partial Public Class usrNavigationGallanex
         Catch ex As Exception
             ' Out-of-range errors leave the function without logging; any other error is logged
             ' under "GridExBaseCon".
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 Exit Function
             End If
             m_GridExRowFormatCon = New myGridEXFormatCondition(Color.Black)

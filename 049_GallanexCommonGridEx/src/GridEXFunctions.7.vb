@@ -395,7 +395,7 @@ Partial Public Class GridExFunctions
             ' Only exceptions whose message begins with the out-of-range text are swallowed,
             ' and the function then returns Nothing. Callers must allow for Nothing. All other
             ' exceptions are rethrown wrapped, with "GridExBase" as the message.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 'htis is a wym error when you change filter ,
             Else
                 GridExBaseCon = New myGridEXFormatCondition(Color.Black)
@@ -458,7 +458,7 @@ Partial Public Class GridExFunctions
         Catch ex As Exception
             ' Same error rule as GridExBaseCon: out-of-range errors return Nothing, and
             ' everything else is wrapped as "GridExBaseConACT".
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 'htis is a wym error when you change filter ,
             Else
                 GridExBaseConACT = New myGridEXFormatCondition(Color.Black)

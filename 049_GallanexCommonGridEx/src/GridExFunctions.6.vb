@@ -174,9 +174,9 @@ Partial Public Class GridExFunctions
                 End If
             End If
         Catch ex As Exception
-            ' The match is on message text, so it only works while the runtime raises this
-            ' exact wording; in that case the method returns Nothing.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            ' The match is on message text, in English or as the runtime words it; in that case
+            ' the method returns Nothing.
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 'Ignore this particular error.. This is thrown when a definition is attempted that has not been initiated
             Else
                 E1FormatCondition = New myGridEXFormatCondition(Color.Black)

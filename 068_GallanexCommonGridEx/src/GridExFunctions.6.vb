@@ -198,12 +198,12 @@ Partial Public Class GridExFunctions
                         ' add no condition.
                         Select Case cRow("Value2")
                             Case "Is TRUE", "IsNot TRUE", "Is NULL", "IsNot NULL"
-                                fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, cRow("ConditionOperator"), True))
+                                fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, fmtCondition.ConditionOperator, True))
                             Case "Is FALSE", "IsNot FALSE"
-                                fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, cRow("ConditionOperator"), False))
+                                fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, fmtCondition.ConditionOperator, False))
                         End Select
                     Else
-                        fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, cRow("ConditionOperator"), fmtCondition.Value1))
+                        fCondition.AddCondition(New Janus.Windows.GridEX.GridEXFilterCondition(fmtCondition.Column, fmtCondition.ConditionOperator, fmtCondition.Value1))
                     End If
                 End If
             End If
@@ -212,7 +212,7 @@ Partial Public Class GridExFunctions
             ' Any failure whose message begins with this text makes the method return Nothing
             ' instead of throwing, so callers must handle a Nothing result. Other failures are
             ' rethrown wrapped, with the original as the inner exception.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 Return Nothing
             Else
                 fmtCondition = New myGridEXFormatCondition(Color.Black)

@@ -394,10 +394,10 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
 
             Return q
         Catch ex As Exception
-            ' Only an error whose message begins with this out-of-range text gives Nothing;
-            ' any other error is rethrown wrapped as "GridExBase". Callers must therefore
-            ' handle both a Nothing result and an exception.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            ' Only an error whose message begins with this out-of-range text, or its localised
+            ' form, gives Nothing; any other error is rethrown wrapped as "GridExBase". Callers
+            ' must therefore handle both a Nothing result and an exception.
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 ''object might not be initialized
                 Return Nothing
             End If
@@ -441,7 +441,7 @@ Partial Public Class GridExFunctions 'GridEx & PrintDoc
         Catch ex As Exception
             ' The same rule applies as in GridExBase: only the out-of-range message gives
             ' Nothing, and any other error is rethrown wrapped.
-            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") Then
+            If ex.Message.StartsWith("Specified argument was out of the range of valid values.") OrElse ex.Message.StartsWith(New ArgumentOutOfRangeException().Message) Then
                 ''object might not be initialized
 
                 Return Nothing
