@@ -242,7 +242,7 @@ Partial Public Class GridExFunctions
                     If gridStyle.BackColor.ToArgb <> "0" Then Style.BackColor = gridStyle.BackColor
                     If gridStyle.ForeColor.ToArgb <> "0" Then Style.ForeColor = gridStyle.ForeColor
 
-                    If gridStyle.FontItalic <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontItalic = gridStyle.Font.Italic
+                    If gridStyle.FontItalic <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontItalic = IIf(gridStyle.Font.Italic, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
                     If gridStyle.FontBold <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontBold = IIf(gridStyle.Font.Bold, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
                     If gridStyle.FontStrikeout <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontStrikeout = IIf(gridStyle.Font.Strikeout, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])
                     If gridStyle.FontUnderline <> Janus.Windows.GridEX.TriState.Default AndAlso Not IsNothing(gridStyle.Font) Then Style.FontUnderline = IIf(gridStyle.Font.Underline, Janus.Windows.GridEX.TriState.[True], Janus.Windows.GridEX.TriState.[False])

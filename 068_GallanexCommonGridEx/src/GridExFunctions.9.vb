@@ -84,7 +84,7 @@ Partial Public Class GridExFunctions
                         If locStyle.ForeColor.ToArgb <> CDbl("0") Then trgStyle.ForeColor = locStyle.ForeColor
                         ' Unlike ExtractStyle, the flags are read from locStyle.Font; a style with
                         ' no Font sets none of them.
-                        If locStyle.FontItalic <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontItalic = CType(locStyle.Font.Italic, TriState)
+                        If locStyle.FontItalic <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontItalic = CType(IIf(locStyle.Font.Italic, TriState.True, TriState.False), TriState)
                         If locStyle.FontBold <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontBold = CType(IIf(locStyle.Font.Bold, TriState.True, TriState.False), TriState)
                         If locStyle.FontStrikeout <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontStrikeout = CType(IIf(locStyle.Font.Strikeout, TriState.True, TriState.False), TriState)
                         If locStyle.FontUnderline <> TriState.NotSet AndAlso Not IsNothing(locStyle.Font) Then trgStyle.FontUnderline = CType(IIf(locStyle.Font.Underline, TriState.True, TriState.False), TriState)
@@ -224,6 +224,7 @@ Partial Public Class GridExFunctions
             Dim app As Microsoft.Office.Interop.Excel.Application = New Microsoft.Office.Interop.Excel.Application()
             Dim workbook As Microsoft.Office.Interop.Excel.Workbook = app.Workbooks.Add()
             Dim worksheet As Microsoft.Office.Interop.Excel.Worksheet = CType(workbook.ActiveSheet(), Microsoft.Office.Interop.Excel.Worksheet)
+            Try
             Dim dc As System.Data.DataColumn
             Dim dr As System.Data.DataRow
             Dim colIndex As Integer = 0
@@ -248,9 +249,11 @@ Partial Public Class GridExFunctions
                 ' Save the Workbook.
                 workbook.SaveAs(filename)
             End If
-            ' Release the Worksheet and Workbook objects.
+            Finally
+            ' Release the Worksheet and Workbook objects, also when filling or saving failed.
             ReleaseObject(worksheet)
-            ' The workbook was already saved, so closing discards nothing and no prompt appears.
+            ' Closing without saving asks nothing; the workbook was saved above unless filling or
+            ' saving failed.
             workbook.Close(SaveChanges:=False)
             ' Worksheet, then workbook, then application are released so no Excel process stays
             ' behind.
@@ -259,6 +262,7 @@ Partial Public Class GridExFunctions
             ' Quit Excel.
             app.Quit()
             ReleaseObject(app)
+            End Try
 
             System.GC.Collect()
             MessageBox.Show("File Export Successfully!")
@@ -289,14 +293,16 @@ Partial Public Class GridExFunctions
         ''' <remarks>Export To Excel</remarks>
         Public Shared Function ExportToExcelApplication(ByRef Grid As Janus.Windows.GridEX.GridEX, Optional ByVal SelectionOnly As Boolean = False) As Boolean
             ' Builds the grid in a hidden new Excel instance, then shows it and leaves it open for
-            ' the user; the COM objects are not released here.
+            ' the user; the COM objects are released here only when building fails.
+            Dim Application As Microsoft.Office.Interop.Excel.Application = Nothing
             Try
                 ' Create New Object of Application and Workbook
-                Dim Application As New Microsoft.Office.Interop.Excel.Application
+                Application = New Microsoft.Office.Interop.Excel.Application
                 Dim Workbook As Microsoft.Office.Interop.Excel.Workbook = Application.Workbooks.Add
                 Dim Worksheet As Microsoft.Office.Interop.Excel.Worksheet = Workbook.Worksheets(1)
 
-                ' Alerts are off so building the sheet never stops on an Excel prompt.
+                ' Alerts are off so building the sheet never stops on an Excel prompt; they are on
+                ' again before the user gets the workbook.
                 Application.DisplayAlerts = False
                 Application.Visible = False
 
@@ -327,6 +333,7 @@ Partial Public Class GridExFunctions
                 End With
 
                 Application.Range("A1").Select()
+                Application.DisplayAlerts = True
                 ' Excel is shown only once the sheet is complete.
                 Application.Visible = True
 
@@ -335,6 +342,14 @@ Partial Public Class GridExFunctions
                 MessageBox.Show(ex.Message(), "ExportToExcel", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
                 Utilities.LogError.Write(ex, "ExportToExcel")
+                If Application IsNot Nothing Then
+                    Try
+                        Application.DisplayAlerts = False
+                        Application.Quit()
+                    Catch
+                    End Try
+                    ReleaseObject(Application)
+                End If
                 Return False
             End Try
             Return True
@@ -349,9 +364,11 @@ Partial Public Class GridExFunctions
             Try
                 Dim wb As Microsoft.Office.Interop.Excel.Application
                 wb = New Microsoft.Office.Interop.Excel.Application
-                ' Suppresses Excel prompts while the file opens.
+                ' Suppresses Excel prompts while the file opens; the user's later edits prompt
+                ' as usual.
                 wb.DisplayAlerts = False
                 wb.Workbooks.Open(DocumentNameAndPath)
+                wb.DisplayAlerts = True
                 wb.Visible = True
             Catch ex As System.Runtime.InteropServices.COMException
                 MessageBox.Show("Microsoft EXCEL failed to respond. Windows returned this error: " & ex.Message() & " Please reboot your PC and try again.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
