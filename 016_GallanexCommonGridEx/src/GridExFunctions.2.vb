@@ -32,6 +32,7 @@ Partial Public Class GridExFunctions
                     mGridEx.LoadLayoutFile(fs)
                     fs.Close()
                 Catch ex As System.Xml.XmlException
+                    fs.Close()
                     ' LayoutNameFactory only decides whether to offer the rebuild. When it is
                     ' empty, a damaged file is skipped silently and the grid keeps its current
                     ' layout.
@@ -39,12 +40,12 @@ Partial Public Class GridExFunctions
                         ' The dialog has only an OK button, so dismissing it in any way returns OK
                         ' and the rebuild always follows.
                         If MessageBox.Show(("This layout file is damaged : " + LayoutFileName.Substring((LayoutFileName.LastIndexOf("\") + 1)) + vbCr + LayoutFileName + vbCr + vbCr + "Click 'OK' to recreate this layout"), "Grid Layout", MessageBoxButtons.OK, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.OK Then
-                            ' The nested call passes an empty LayoutNameFactory, so if the file
-                            ' fails to parse again there it is ignored rather than prompting and
-                            ' recursing without end. It also omits the optional arguments, so the
-                            ' nested pass applies no type-specific adjustments before the grid is
-                            ' saved back over the damaged file.
-                            GridExLoadLayouts(LayoutFileName, "", mGridEx, HostFramework)
+                            ' The nested call loads the factory layout and passes an empty
+                            ' LayoutNameFactory, so if that file fails to parse it is ignored
+                            ' rather than prompting and recursing without end. It also omits the
+                            ' optional arguments, so the nested pass applies no type-specific
+                            ' adjustments before the grid is saved back over the damaged file.
+                            GridExLoadLayouts(LayoutNameFactory, "", mGridEx, HostFramework)
                             GridExSaveLayouts(LayoutFileName, mGridEx)
                         End If
                     End If

@@ -50,10 +50,10 @@ Partial Public Class GridExFunctions
                     Next
 
                 Catch ex As Xml.XmlException
-                    ' Damaged XML is rebuilt only when LayoutNameFactory is non-empty. The retry
-                    ' passes an empty name, so if the file fails again there, the user is not
-                    ' prompted a second time. The save that follows writes the rebuilt grid over
-                    ' the damaged file.
+                    ' Damaged XML is rebuilt from the factory layout only when LayoutNameFactory is
+                    ' non-empty. The retry passes an empty name, so if that file fails there, the
+                    ' user is not prompted a second time. The save that follows writes the rebuilt
+                    ' grid over the damaged file.
                     If LayoutNameFactory <> String.Empty Then
                         ' The message shows the text after the last backslash and then the full
                         ' path. When the path has no backslash, LastIndexOf returns -1, so the
@@ -62,7 +62,7 @@ Partial Public Class GridExFunctions
                                            & Chr(13) & LayoutFileName & Chr(13) & Chr(13) & "Click 'OK' to recreate this layout", _
                                    "Grid Layout", MessageBoxButtons.OK, _
                                    MessageBoxIcon.Warning) = Windows.Forms.DialogResult.OK Then
-                            GridExLoadLayouts(LayoutFileName, "", mGridEx, HostFramework)
+                            GridExLoadLayouts(LayoutNameFactory, "", mGridEx, HostFramework)
                             GridExSaveLayouts(LayoutFileName, mGridEx)
                         End If
                     End If
