@@ -60,8 +60,8 @@ Partial Public Class GridExFunctions
                 With ColSet
                     If .Visible And .Position >= 0 Then
                         ' This is the width in columns of the data area, used for spacer and
-                        ' preview spans. Spacers add the group count minus 1. For example, two
-                        ' visible sets of 3 columns with 2 groups give a COLSPAN of 6 + 2 - 1 = 7.
+                        ' preview spans. Spacers add the group count. For example, two visible
+                        ' sets of 3 columns with 2 groups give a COLSPAN of 6 + 2 = 8.
                         TotalVisibleColumnCount += .ColumnCount
                     End If
                 End With
