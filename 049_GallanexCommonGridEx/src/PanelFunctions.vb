@@ -46,13 +46,12 @@ Public Class PanelFunctions
 
         Else
             ' Try and create a new xml layout file
-            Dim MyStreamNew As System.IO.FileStream
             Try
 
                 PanelSaveLayouts(LayoutPath, PanelManager)
-                MyStreamNew = New System.IO.FileStream(LayoutPath, System.IO.FileMode.Open)
-                PanelManager.LoadLayoutFile(MyStreamNew)
-                MyStreamNew.Close()
+                Using MyStreamNew As New System.IO.FileStream(LayoutPath, System.IO.FileMode.Open)
+                    PanelManager.LoadLayoutFile(MyStreamNew)
+                End Using
 
                 If PanelManager.CurrentLayout IsNot Nothing Then
                     PanelManager.CurrentLayout.Update()

@@ -65,9 +65,9 @@ Public Class PanelFunctions
             Try
                 'If for some reason the user deletes a layout file the form disappears.  This puts the form back up.
                 PanelSaveLayouts(LayoutFileName, PanelManager)
-                Dim mLayoutStream As New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Open)
-                PanelManager.LoadLayoutFile(mLayoutStream)
-                mLayoutStream.Close()
+                Using mLayoutStream As New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Open)
+                    PanelManager.LoadLayoutFile(mLayoutStream)
+                End Using
                 If Not IsNothing(PanelManager.CurrentLayout) Then
                     PanelManager.CurrentLayout.Update()
                 End If
