@@ -511,7 +511,7 @@ Partial Public Class frmDesignerMobile
 
         Me.GridEx.ScrollBars = cboScrollBars.SelectedItem
 
-        ' Automatic switches column auto-resize on. None, Vertical, Horizontal and Both switch it
+        ' Automatic and Vertical switch column auto-resize on. None, Horizontal and Both switch it
         ' off, which also widens the visible columns by 5 pixels each time. The text of
         ' cboAutoSize is not updated here.
         Select Case Me.GridEx.ScrollBars
@@ -525,7 +525,7 @@ Partial Public Class frmDesignerMobile
 
             Case Janus.Windows.GridEX.ScrollBars.Vertical
 
-                SetAutoSize(False)
+                SetAutoSize(True)
 
 
             Case Janus.Windows.GridEX.ScrollBars.Automatic

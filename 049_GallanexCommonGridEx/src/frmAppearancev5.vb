@@ -360,7 +360,7 @@ Public Class frmAppearancev5
 
     Private Sub cboScrollBars_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         m_Grid.ScrollBars = cboScrollBars.SelectedItem
-        ' Automatic and None turn column autosize on. Any choice with a vertical or horizontal bar
+        ' Automatic, None and Vertical turn column autosize on. Any choice with a horizontal bar
         ' turns it off.
         Select Case m_Grid.ScrollBars
             Case Janus.Windows.GridEX.ScrollBars.Automatic
@@ -376,7 +376,7 @@ Public Class frmAppearancev5
                 SetAutoSize(True)
 
             Case Janus.Windows.GridEX.ScrollBars.Vertical
-                SetAutoSize(False)
+                SetAutoSize(True)
         End Select
 
     End Sub

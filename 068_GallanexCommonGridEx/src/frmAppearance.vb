@@ -284,7 +284,7 @@ Public Class frmAppearance
 
     Private Sub cboScrollBars_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         m_Grid.ScrollBars = CInt(Me.cboScrollBars.SelectedItem)
-        ' None turns column auto-resize on. Both, Horizontal, Vertical and Automatic turn it
+        ' None and Vertical turn column auto-resize on. Both, Horizontal and Automatic turn it
         ' off. The cboAutoSize text is not updated to match.
         Select Case m_Grid.ScrollBars
             Case ScrollBars.Both
@@ -292,7 +292,7 @@ Public Class frmAppearance
             Case ScrollBars.Horizontal
                 Me.SetAutoSize(False)
             Case ScrollBars.Vertical
-                Me.SetAutoSize(False)
+                Me.SetAutoSize(True)
             Case ScrollBars.None
                 Me.SetAutoSize(True)
             Case ScrollBars.Automatic
