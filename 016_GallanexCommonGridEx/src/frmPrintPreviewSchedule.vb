@@ -81,9 +81,10 @@ Public Class frmPrintPreviewSchedule
     Private Sub cmdDocumentName_ControlValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
         SchedulePrintDocument.HeaderCenter = sender.controlvalue
         Dim dp As System.Drawing.Printing.PrintDocument = PrintPreviewControl1.Document
-        ' Assigning the same document again makes the control rebuild its pages, so the new header
-        ' text shows at once.
+        ' Assigning the same document again does not rebuild its pages, so the preview is
+        ' invalidated to show the new header text.
         Me.PrintPreviewControl1.Document = dp
+        Me.PrintPreviewControl1.InvalidatePreview()
     End Sub
     Private Sub comboFitToPage_SelectedItemChanged(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub

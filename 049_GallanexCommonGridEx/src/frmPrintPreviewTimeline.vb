@@ -131,13 +131,14 @@ Public Class frmPrintPreviewTimeline
     End Sub
 
     ''' <summary>
-    ''' The edited name is written to the document, which is then assigned again to rebuild the preview.
+    ''' The edited name is written to the document, which is then assigned again and the preview invalidated.
     ''' </summary>
     Private Sub cmdDocumentName_ControlValueChanged(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
         Dim doc As System.Drawing.Printing.PrintDocument
         doc = PrintPreviewControl1.Document
         doc.DocumentName = Convert.ToString(Me.cmdDocumentName.ControlValue)
         PrintPreviewControl1.Document = doc
+        PrintPreviewControl1.InvalidatePreview()
     End Sub
 
     Private Sub comboFitToPage_SelectedItemChanged(ByVal sender As Object, ByVal e As System.EventArgs)

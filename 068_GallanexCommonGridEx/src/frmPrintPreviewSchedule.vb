@@ -129,9 +129,10 @@ Public Class frmPrintPreviewSchedule
     Private Sub cmdDocumentName_ControlValueChanged(sender As Object, e As Janus.Windows.UI.CommandBars.CommandEventArgs)
         ' Late-bound read of ControlValue, which only compiles with Option Strict Off.
         Me.SchedulePrintDocument.HeaderCenter = sender.controlvalue
-        ' The current document is reassigned to itself so the preview redraws with the new header.
+        ' Reassigning the document does not render it again, so the preview is invalidated.
         Dim doc = Me.PrintPreviewControl1.Document
         Me.PrintPreviewControl1.Document = doc
+        Me.PrintPreviewControl1.InvalidatePreview()
     End Sub
 
     Private Sub comboFitToPage_SelectedItemChanged(ByVal sender As Object, ByVal e As EventArgs)

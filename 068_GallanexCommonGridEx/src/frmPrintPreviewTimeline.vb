@@ -154,11 +154,12 @@ Public Class frmPrintPreviewTimeline
     Private Sub cmdDocumentName_ControlValueChanged _
       (ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs)
 
-        ' The typed name is copied into the document, and reassigning the current document
-        ' refreshes the preview.
+        ' The typed name is copied into the document; reassigning the current document does not
+        ' render it again, so the preview is invalidated.
         Dim doc As Printing.PrintDocument = PrintPreviewControl1.Document
         doc.DocumentName = Convert.ToString(cmdDocumentName.ControlValue)
         PrintPreviewControl1.Document = doc
+        PrintPreviewControl1.InvalidatePreview()
 
 
     End Sub
