@@ -472,6 +472,8 @@ Public Class Images
          g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
          ' The whole icon is squeezed into 16 × 16 whatever its original size.
          g.DrawImage(cBitmap, New Rectangle(0, 0, 16, 16), New Rectangle(0, 0, cBitmap.Width, cBitmap.Height), GraphicsUnit.Pixel)
+         g.Dispose()
+         cBitmap.Dispose()
          Return cNewBitmap
       Catch ex As Exception
          Throw ex

@@ -538,6 +538,8 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
         grTinted.DrawImage(bmpSource, New Rectangle(0, 0, bmpSource.Width, _
             bmpSource.Height), 0, 0, bmpSource.Width, bmpSource.Height, GraphicsUnit.Pixel, iaAttributes _
         )
+        grTinted.Dispose()
+        iaAttributes.Dispose()
 
         Tint = bmpTinted
 
@@ -743,6 +745,8 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
 
             cGraphics.InterpolationMode = InterpolationMode.HighQualityBicubic
             cGraphics.DrawImage(cBitmap, New Rectangle(0, 0, 16, 16), New Rectangle(0, 0, cBitmap.Width, cBitmap.Height), GraphicsUnit.Pixel)
+            cGraphics.Dispose()
+            cBitmap.Dispose()
 
             ConvertIcontoBitmap16 = cBitmap16
 
@@ -957,7 +961,7 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
     ''' <returns>An Image object representing the base64 encoded image.</returns>
     ''' <remarks>The input string that contains the base64 encoded image is converted to a byte array 
     ''' that is then read into the memory stream.  The image can then be instantiated by created a new Image from 
-    ''' the memory stream.  The memory stream is disposed upon exit.</remarks>
+    ''' the memory stream.  The memory stream is left open, as the image needs it for its whole lifetime.</remarks>
     Public Shared Function ConvertStringToImage(imageEncodedString As String) As Image
         Try
             ' Null or empty input gives Nothing. Invalid base64 throws FormatException, which
@@ -969,11 +973,9 @@ Color, ByVal sngScaleDepth As Single) As Bitmap
             Dim memstream As New System.IO.MemoryStream()
             Dim bytes As Byte() = Convert.FromBase64String(imageEncodedString)
 
-            Using memstream
-                memstream.Write(bytes, 0, bytes.Length)
-                memstream.Position = 0
-                value = System.Drawing.Image.FromStream(memstream)
-            End Using
+            memstream.Write(bytes, 0, bytes.Length)
+            memstream.Position = 0
+            value = System.Drawing.Image.FromStream(memstream)
 
             Return value
         Catch ex As Exception
