@@ -525,6 +525,8 @@ Public Class Images
             iGDI.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             ' The whole icon bitmap is scaled to 16x16, e.g. a 32x32 icon is halved on each side.
             iGDI.DrawImage(iBit, New Rectangle(0, 0, 16, 16), New Rectangle(0, 0, iBit.Width, iBit.Height), GraphicsUnit.Pixel)
+            iGDI.Dispose()
+            iBit.Dispose()
             Return iBit16
         Catch Ex As Exception
             Throw Ex
@@ -680,13 +682,12 @@ Public Class Images
             Dim returnImage As Image = Nothing
             Dim ms As New System.IO.MemoryStream()
             imageAsBytes = Convert.FromBase64String(imageEncodedString)
-            Using ms
-                ms.Write(imageAsBytes, 0, imageAsBytes.Length)
-                ' Set to position 0.
-                ms.Position = 0
-                ' Get Image.
-                returnImage = Image.FromStream(ms)
-            End Using
+            ' The stream is left open, as the image needs it for its whole lifetime.
+            ms.Write(imageAsBytes, 0, imageAsBytes.Length)
+            ' Set to position 0.
+            ms.Position = 0
+            ' Get Image.
+            returnImage = Image.FromStream(ms)
 
             Return returnImage
 
