@@ -17,13 +17,17 @@ Public Class Computer
                 If RunSilent = True Then
                     psRegsvr.StartInfo.Arguments = """" & DLLFilePath & """ /s"
                     psRegsvr.Start()
+                    psRegsvr.WaitForExit()
+                    RegisterDLL = (psRegsvr.ExitCode = 0)
                     psRegsvr.Close()
                 Else
                     psRegsvr.StartInfo.Arguments = """" & DLLFilePath & """"
                     psRegsvr.Start()
+                    psRegsvr.WaitForExit()
+                    RegisterDLL = (psRegsvr.ExitCode = 0)
                     psRegsvr.Close()
                 End If
-                Return True
+                Return RegisterDLL
             Else
                 Return False
             End If
@@ -220,12 +224,10 @@ Public Class Computer
     End Function
 
     Public Shared Function GetTextFromFile(ByVal FullPath As String) As String
-        Dim StreamIn As StreamReader
         Try
-            StreamIn = New StreamReader(FullPath)
-            Dim text As String = StreamIn.ReadToEnd
-            StreamIn.Close()
-            Return text
+            Using StreamIn As New StreamReader(FullPath)
+                Return StreamIn.ReadToEnd
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -233,11 +235,10 @@ Public Class Computer
 
     Public Shared Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String) As Boolean
         Dim bAns As Boolean = False
-        Dim objReader As StreamWriter
         Try
-            objReader = New StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New StreamWriter(FullPath)
+                objReader.Write(strData)
+            End Using
             bAns = True
         Catch ex As Exception
             Throw ex

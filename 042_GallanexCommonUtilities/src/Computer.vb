@@ -7,9 +7,8 @@ Imports System.Windows.Forms
 
 Public Class Computer
     ''' <summary>
-    ''' True only means regsvr32 was launched. It is not awaited, so whether registration succeeded
-    ''' is not known. A missing file returns False without launching. /s suppresses regsvr32's
-    ''' dialogs.
+    ''' True only when regsvr32, awaited, exits with 0, that is when registration succeeded. A
+    ''' missing file returns False without launching. /s suppresses regsvr32's dialogs.
     ''' </summary>
     Public Shared Function RegisterDLL(ByVal DLLFilePath As String, ByVal RunSilent As Boolean) As Boolean
         Try
@@ -20,14 +19,17 @@ Public Class Computer
                 If RunSilent Then
                     oProc.StartInfo.Arguments = Chr(34) & DLLFilePath & Chr(34) & " /s"
                     oProc.Start()
-                    ' Close releases the handle only; the started process keeps running.
+                    oProc.WaitForExit()
+                    RegisterDLL = (oProc.ExitCode = 0)
                     oProc.Close()
                 Else
                     oProc.StartInfo.Arguments = Chr(34) & DLLFilePath & Chr(34)
                     oProc.Start()
+                    oProc.WaitForExit()
+                    RegisterDLL = (oProc.ExitCode = 0)
                     oProc.Close()
                 End If
-                Return True
+                Return RegisterDLL
             Else
                 Return False
             End If
@@ -40,7 +42,7 @@ Public Class Computer
     End Function
 
     ''' <summary>
-    ''' Same rules as RegisterDLL; /u unregisters.
+    ''' As RegisterDLL, /u unregistering, but regsvr32 is not awaited: True means it was launched.
     ''' </summary>
     Public Shared Function UnRegisterDLL(ByVal DLLFilePath As String, ByVal RunSilent As Boolean) As Boolean
         Try
@@ -295,11 +297,9 @@ Public Class Computer
         Try
 
             ' StreamReader takes the encoding from a byte-order mark and otherwise reads UTF-8.
-            Dim sr As New System.IO.StreamReader(FullPath)
-            Dim strData As String
-            strData = sr.ReadToEnd()
-            sr.Close()
-            Return strData
+            Using sr As New System.IO.StreamReader(FullPath)
+                Return sr.ReadToEnd()
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -311,9 +311,9 @@ Public Class Computer
     Public Shared Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String) As Boolean
         Dim bAns As Boolean = False
         Try
-            Dim objReader As New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+            End Using
             bAns = True
         Catch Ex As Exception
             Throw Ex

@@ -154,9 +154,8 @@ Public Class Computer
 
 
     ''' <summary>
-    ''' regsvr32 is started and not waited on, so True means it was launched, not that registration
-    ''' succeeded; Close only frees the handle. /s suppresses its message boxes. A missing file or
-    ''' any exception gives False.
+    ''' Waits for regsvr32 and gives True only when it exits with 0, that is when registration
+    ''' succeeded. /s suppresses its message boxes. A missing file or any exception gives False.
     ''' </summary>
     Public Shared Function RegisterDLL(DLLFilePath As String, RunSilent As Boolean) As Boolean
         Try
@@ -168,13 +167,17 @@ Public Class Computer
                 If RunSilent Then
                     ServerProcess.StartInfo.Arguments = """" & DLLFilePath & """ /s"
                     ServerProcess.Start()
+                    ServerProcess.WaitForExit()
+                    RegisterDLL = (ServerProcess.ExitCode = 0)
                     ServerProcess.Close()
                 Else
                     ServerProcess.StartInfo.Arguments = """" & DLLFilePath & """"
                     ServerProcess.Start()
+                    ServerProcess.WaitForExit()
+                    RegisterDLL = (ServerProcess.ExitCode = 0)
                     ServerProcess.Close()
                 End If
-                Return True
+                Return RegisterDLL
             Else
                 Return False
             End If
@@ -185,7 +188,7 @@ Public Class Computer
     End Function
 
     ''' <summary>
-    ''' Same flow as RegisterDLL, with /u to unregister.
+    ''' As RegisterDLL, with /u to unregister, but regsvr32 is not awaited: True means it was launched.
     ''' </summary>
     Public Shared Function UnRegisterDLL(DLLFilePath As String, RunSilent As Boolean) As Boolean
         Try
@@ -399,15 +402,11 @@ Public Class Computer
     End Function
 
     Public Shared Function GetTextFromFile(FullPath As String) As String
-        Dim sr As System.IO.StreamReader
-        Dim sData As String
-
         Try
             ' StreamReader takes the encoding from a byte-order mark and otherwise reads UTF-8.
-            sr = New System.IO.StreamReader(FullPath)
-            sData = sr.ReadToEnd
-            sr.Close()
-            Return sData
+            Using sr As New System.IO.StreamReader(FullPath)
+                Return sr.ReadToEnd
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -419,12 +418,11 @@ Public Class Computer
     ''' </summary>
     Public Shared Function SaveTextToFile(strData As String, FullPath As String) As Boolean
         Dim bAns As Boolean = False
-        Dim objReader As System.IO.StreamWriter
 
         Try
-            objReader = New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+            End Using
             bAns = True
         Catch ex As Exception
             Throw ex

@@ -16,14 +16,18 @@ Public Class Computer
                     If RunSilent = True Then
                         .StartInfo.Arguments = "" & Chr(34) & DLLFilePath & Chr(34) & " /s"
                         .Start()
+                        .WaitForExit()
+                        RegisterDLL = (.ExitCode = 0)
                         .Close()
                     Else
                         .StartInfo.Arguments = "" & Chr(34) & DLLFilePath & Chr(34) & ""
                         .Start()
+                        .WaitForExit()
+                        RegisterDLL = (.ExitCode = 0)
                         .Close()
                     End If
                 End With
-                Return True
+                Return RegisterDLL
             Else
                 Return False
             End If
@@ -236,12 +240,9 @@ Public Class Computer
     ''Will return The text of a file
     Public Shared Function GetTextFromFile(ByVal FullPath As String) As String
         Try
-            Dim sReader As System.IO.StreamReader
-            sReader = New System.IO.StreamReader(FullPath)
-            Dim outText As String
-            outText = sReader.ReadToEnd
-            sReader.Close()
-            Return outText
+            Using sReader As New System.IO.StreamReader(FullPath)
+                Return sReader.ReadToEnd
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -251,11 +252,10 @@ Public Class Computer
     ''Will write a string to a Full Path
     Public Shared Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String) As Boolean
         Dim bAns As Boolean = False
-        Dim objReader As System.IO.StreamWriter
         Try
-            objReader = New System.IO.StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            Using objReader As New System.IO.StreamWriter(FullPath)
+                objReader.Write(strData)
+            End Using
             bAns = True
         Catch Ex As Exception
             Throw Ex
