@@ -162,9 +162,8 @@ Public Module ZipUtil
   End Function
 
   ''' <summary>
-  ''' With Rename set, outputFolder must contain "\Gallanex". For "C:\App\Gallanex", the old
-  ''' "C:\App\LastWrite" is deleted and the current folder is renamed to it. If the path lacks
-  ''' "\Gallanex", Replace leaves it unchanged.
+  ''' With Rename set, the output folder's old LastWrite sibling is deleted and the current folder
+  ''' is renamed to it: for "C:\App\Gallanex", "C:\App\LastWrite".
   ''' </summary>
   Public Function UnZipFiles(ByVal zipPathAndFile As String, ByVal outputFolder As String, ByVal password As String, ByVal deleteZipFile As Boolean, ByVal Overwrite As Boolean, ByVal Rename As Boolean) As Boolean
 
@@ -180,8 +179,9 @@ Public Module ZipUtil
       'Rename existing files if Rename property set.
       If Rename = True Then
         'If Archive \LastWrite item exists, delete
-        If Directory.Exists(outputFolder.Replace("\Gallanex", "\LastWrite")) = True Then
-          Directory.Delete(outputFolder.Replace("\Gallanex", "\LastWrite"), True)
+        Dim lastWriteFolder As String = Path.Combine(Path.GetDirectoryName(outputFolder.TrimEnd("\"c, "/"c)), "LastWrite")
+        If Directory.Exists(lastWriteFolder) = True Then
+          Directory.Delete(lastWriteFolder, True)
         End If
 
         'Rename existing directories

@@ -129,10 +129,10 @@ Public Module ZipUtil
 
             If Rename = True Then
                 ' Keeps the current output folder as a sibling named LastWrite and starts from an
-                ' empty folder. Any earlier copy, found by swapping "\Gallanex" for "\LastWrite" in
-                ' the path, is deleted first.
-                If IO.Directory.Exists(outputFolder.Replace("\Gallanex", "\LastWrite")) Then
-                    IO.Directory.Delete(outputFolder.Replace("\Gallanex", "\LastWrite"), True)
+                ' empty folder. Any earlier LastWrite sibling is deleted first.
+                Dim lastWriteFolder As String = Path.Combine(Path.GetDirectoryName(outputFolder.TrimEnd("\"c, "/"c)), "LastWrite")
+                If IO.Directory.Exists(lastWriteFolder) Then
+                    IO.Directory.Delete(lastWriteFolder, True)
                 End If
                 If IO.Directory.Exists(outputFolder) Then
                     My.Computer.FileSystem.RenameDirectory(outputFolder, "LastWrite")
