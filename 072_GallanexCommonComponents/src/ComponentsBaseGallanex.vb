@@ -594,13 +594,13 @@ Partial Public Class ComponentsBaseGallanex
             If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Me.ComponentStyle = dialog.ComponentStyle
                 Me.ACTTableName = dialog.ACTTableName
-                ' Setting TableName can build the list at once. It uses the style and table set
-                ' just above, and the ShowToolbar, ShowModePanel and EntityTabMode values that are
-                ' current at that moment, not the ones assigned below.
+                Me.ShowModePanel = dialog.ShowModePanel
+                ' Setting TableName can build the list at once. It uses the style, table and mode
+                ' panel set just above, and the ShowToolbar and EntityTabMode values that are
+                ' current at that moment; ShowToolbar's setter passes the one below on to it.
                 Me.TableName = dialog.TableName
                 Me.ShowToolbar = dialog.ShowToolbar()
                 Me.ShowAllRecords = dialog.ShowAllRecords
-                Me.ShowModePanel = dialog.ShowModePanel
                 Me.Dock = dialog.DockState
 
                 Select Case HostApplication.CurrentViewName

@@ -363,19 +363,27 @@ Public Class ComponentsBaseOppGallanex
                     ' The field is declared as AttachedToList. This cast throws if the instance is
                     ' not a usrAttachedToList, and the exception is logged below.
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
                 Case LayoutType.ContactDetailView And CBool(currentForm = "Contact Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case LayoutType.GroupDetailView And CBool(currentForm = "Group Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
                 Case LayoutType.OpportunityDetailView And CBool(currentForm = "Opportunity Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     DirectCast(usrComponentControlGeneric, usrAttachedToList).DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
             End Select

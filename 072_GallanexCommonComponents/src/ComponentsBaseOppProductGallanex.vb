@@ -313,19 +313,27 @@ Public Class ComponentsBaseOppProductGallanex
                     ' list.
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
                 Case LayoutType.ContactDetailView And CBool(currentForm = "Contact Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
                 Case LayoutType.GroupDetailView And CBool(currentForm = "Group Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
                 Case LayoutType.OpportunityDetailView And CBool(currentForm = "Opportunity Detail")
                     usrComponentControlGeneric.RemoveAllHandlers()
                     usrComponentControlGeneric.DisposeView()
+                    Me.Controls.Remove(usrComponentControlGeneric)
+                    usrComponentControlGeneric.Dispose()
                     usrComponentControlGeneric = Nothing
 
             End Select
