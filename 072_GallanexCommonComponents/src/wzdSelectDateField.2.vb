@@ -35,7 +35,7 @@ Public Class wzdSelectDateField
             If UiCmbFormat.SelectedValue IsNot Nothing Then
                 Dim lcString As String = ""
                 lcString = UiCmbFormat.SelectedValue.ToString
-                If lcString.toupper = "Character" Then
+                If lcString.toupper = "CHARACTER" Then
                     lcString = ""
                 End If
 
