@@ -179,14 +179,18 @@ Public Class ComponentsBaseOppProductGallanex
                 Me.Controls.Remove(usrComponentControlGeneric)
                 usrComponentControlGeneric = Nothing
             End If
-            RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
-            RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
-            RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
-            RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
+            DetachLayoutHandlers()
         Catch ex As Exception
             LogError.Write(ex, "removeControl")
         End Try
 
+    End Sub
+
+    Private Sub DetachLayoutHandlers()
+        RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
+        RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
+        RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
+        RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
     End Sub
     ''' <summary>
     ''' Creates the product list once. Calling it again only reloads preferences and leaves an
@@ -206,10 +210,7 @@ Public Class ComponentsBaseOppProductGallanex
                 Me.Controls.Add(usrComponentControlGeneric)
                 usrComponentControlGeneric.Dock = System.Windows.Forms.DockStyle.Fill
                 usrComponentControlGeneric.BringToFront()
-                RemoveHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
-                RemoveHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
-                RemoveHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
-                RemoveHandler HostApplication.ApplicationState.LayoutLoading, AddressOf ACTAppState_LayoutLoading
+                DetachLayoutHandlers()
                 AddHandler HostApplication.ApplicationState.LayoutChanged, AddressOf ACTAppState_LayoutChanged
                 AddHandler HostApplication.ApplicationState.LayoutChanging, AddressOf ACTAppState_LayoutChanging
                 AddHandler HostApplication.ApplicationState.LayoutLoaded, AddressOf ACTAppState_LayoutLoaded
