@@ -126,16 +126,20 @@ Public Class ComboBoxCheckedGallanex : Inherits ComboBox
         End Get
         Set(ByVal value As Boolean)
             _isEnabled = value
-            ' Setting False before the control has a parent throws NullReferenceException, because
-            ' Parent is read here.
+            ' Setting False before the control has a parent leaves the background until a parent
+            ' is assigned; OnParentChanged then copies the parent's BackColor.
             If value = False Then
-                BackColor = Parent.BackColor
+                If Parent IsNot Nothing Then BackColor = Parent.BackColor
             Else
                 BackColor = Color.White
             End If
             Invalidate()
         End Set
     End Property
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        MyBase.OnParentChanged(e)
+        If Not _isEnabled AndAlso Parent IsNot Nothing Then BackColor = Parent.BackColor
+    End Sub
     Private _isVisible As Boolean = True
     ''' <summary>
     ''' Stores the flag and repaints. The Visible property is not touched.

@@ -73,8 +73,8 @@ Public Class ComboBoxCheckedGallanex
     End Property
 
     ''' <summary>
-    ''' Only the colour and repaint change, not Enabled. Setting False needs a Parent, and setting
-    ''' True always restores White.
+    ''' Only the colour and repaint change, not Enabled. Setting False before a Parent is set takes
+    ''' the parent's colour once it is (OnParentChanged), and setting True always restores White.
     ''' </summary>
     <Browsable(False)>
     Public Property isEnabled() As Boolean
@@ -84,13 +84,17 @@ Public Class ComboBoxCheckedGallanex
         Set(ByVal value As Boolean)
             Me._isEnabled = value
             If Not value Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent IsNot Nothing Then Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If
             Me.Invalidate()
         End Set
     End Property
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        MyBase.OnParentChanged(e)
+        If Not Me._isEnabled AndAlso Me.Parent IsNot Nothing Then Me.BackColor = Me.Parent.BackColor
+    End Sub
 
     ''' <summary>
     ''' Stores the flag and repaints; Visible is left unchanged.

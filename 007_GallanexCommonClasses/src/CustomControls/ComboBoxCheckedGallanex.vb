@@ -109,16 +109,20 @@ Namespace CustomControls
             End Get
             Set(ByVal value As Boolean)
                 Me._isEnabled = value
-                ' Parent must be set before False is assigned, because the back colour is copied
-                ' from it.
+                ' Set before the control has a parent, the back colour is copied once a parent
+                ' is assigned (OnParentChanged).
                 If Not value Then
-                    MyBase.BackColor = Me.Parent.BackColor
+                    If Me.Parent IsNot Nothing Then MyBase.BackColor = Me.Parent.BackColor
                 Else
                     MyBase.BackColor = Drawing.Color.White
                 End If
                 MyBase.Invalidate()
             End Set
         End Property
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            MyBase.OnParentChanged(e)
+            If Not Me._isEnabled AndAlso Me.Parent IsNot Nothing Then MyBase.BackColor = Me.Parent.BackColor
+        End Sub
 
         <Browsable(False)> _
         Public Property isVisible() As Boolean

@@ -96,9 +96,10 @@ Public ReadOnly Property ACTPropertyName() As Object
         Set(ByVal value As Boolean)
             _isEnabled = value
             ' Only the look changes: a disabled control takes its parent's back colour, and
-            ' Enabled is untouched. Needs a Parent when set to False.
+            ' Enabled is untouched. Set to False before a Parent exists, the colour is taken
+            ' once one is assigned (OnParentChanged).
             If value = False Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent IsNot Nothing Then Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If
@@ -107,6 +108,10 @@ Public ReadOnly Property ACTPropertyName() As Object
         End Set
 
     End Property
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        MyBase.OnParentChanged(e)
+        If Not _isEnabled AndAlso Me.Parent IsNot Nothing Then Me.BackColor = Me.Parent.BackColor
+    End Sub
 
 
     <System.ComponentModel.Browsable(False)> _
