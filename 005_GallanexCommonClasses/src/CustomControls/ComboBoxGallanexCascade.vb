@@ -47,6 +47,16 @@ Namespace CustomControls
             MyBase.New()
         End Sub
 
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso HostApplication IsNot Nothing Then
+                RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
         <Browsable(False)> _
         Public Property HostApplication() As ActApplication
             Get
@@ -119,14 +129,17 @@ Namespace CustomControls
                             DropdownGetValue()
                         Case "COMPANY"
                             CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, HostFramework)
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "GROUP"
                             GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(value, HostFramework)
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "OPPORTUNITY"
                             OpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, value)
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                     End Select
@@ -230,9 +243,10 @@ Namespace CustomControls
                         Me.Text = String.Empty
                     End If
                 End If
-                AddHandler Me.TextChanged, UpdateListDetailsEventHandler
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "ComboBoxGallanexCascade:RefreshUI")
+            Finally
+                AddHandler Me.TextChanged, UpdateListDetailsEventHandler
             End Try
         End Sub
 
