@@ -69,11 +69,11 @@ Public Class ComboBoxURLGallanex
 
             Select Case _mruKeyHive
                 Case MRUKeyHive.CurrentUser
-                    ' OpenSubKey returns Nothing when the key is missing, and callers treat that
-                    ' as having no list.
-                    mruKey = Registry.CurrentUser.OpenSubKey(_mruKey, writable)
+                    ' For reading, OpenSubKey returns Nothing when the key is missing, and callers
+                    ' treat that as having no list. For writing, the key is created if missing.
+                    mruKey = If(writable, Registry.CurrentUser.CreateSubKey(_mruKey), Registry.CurrentUser.OpenSubKey(_mruKey, False))
                 Case MRUKeyHive.LocalMachine
-                    mruKey = Registry.LocalMachine.OpenSubKey(_mruKey, writable)
+                    mruKey = If(writable, Registry.LocalMachine.CreateSubKey(_mruKey), Registry.LocalMachine.OpenSubKey(_mruKey, False))
             End Select
 
             Return mruKey
@@ -105,7 +105,7 @@ Public Class ComboBoxURLGallanex
                 ' reference test ends the loop at the first gap. With url1 and url3 present, only
                 ' url1 is loaded.
                 While entry IsNot defaultValue
-                    Me.Items.Add(entry)
+                    If Me.Items.IndexOf(entry) = -1 Then Me.Items.Add(entry)
                     i += 1
                     entry = mruKey.GetValue(String.Format(urlKeyFormat, i), defaultValue)
                 End While
@@ -172,9 +172,13 @@ Public Class ComboBoxURLGallanex
                 mruKey = GetMRUKey(True)
 
                 If Not (mruKey Is Nothing) Then
-                    ' Items.Count is read after the Add, so with three items already present the
-                    ' text is stored as url4.
-                    mruKey.SetValue(String.Format("url{0}", Me.Items.Count), Me.Text)
+                    ' The text gets the first free number, so loading, which stops at the first
+                    ' gap, reads it back. With url1 to url3 stored, it is stored as url4.
+                    Dim n As Integer = 1
+                    While mruKey.GetValue(String.Format("url{0}", n)) IsNot Nothing
+                        n += 1
+                    End While
+                    mruKey.SetValue(String.Format("url{0}", n), Me.Text)
                 End If
             Catch ex As Exception
                 TraceIgnoredError(ex)

@@ -67,9 +67,17 @@ Public Class ComboBoxURLGallanex
         ' Any hive value other than these two leaves the result as Nothing.
         Select Case _mruKeyHive
             Case MRUKeyHive.LocalMachine
-                result = Registry.LocalMachine.OpenSubKey(_mruKey, writable)
+                If writable Then
+                    result = Registry.LocalMachine.CreateSubKey(_mruKey)
+                Else
+                    result = Registry.LocalMachine.OpenSubKey(_mruKey, False)
+                End If
             Case MRUKeyHive.CurrentUser
-                result = Registry.CurrentUser.OpenSubKey(_mruKey, writable)
+                If writable Then
+                    result = Registry.CurrentUser.CreateSubKey(_mruKey)
+                Else
+                    result = Registry.CurrentUser.OpenSubKey(_mruKey, False)
+                End If
         End Select
         Return result
     End Function
@@ -101,7 +109,9 @@ Public Class ComboBoxURLGallanex
                 ' object only when a name is missing, so the reference test stops at the first gap
                 ' in the numbering.
                 While (InlineAssignHelper(url, key.GetValue(String.Format(urlFormat, i), defValue))) IsNot defValue
-                    Items.Add(url)
+                    If Items.IndexOf(url) = -1 Then
+                        Items.Add(url)
+                    End If
                     i += 1
                 End While
             End If
@@ -130,9 +140,13 @@ Public Class ComboBoxURLGallanex
                 key = GetMRUKey(True)
 
                 If key IsNot Nothing Then
-                    ' Items.Count is taken after the Add above, so the new entry gets the next
-                    ' number. With url1 to url3 loaded, the fourth item is saved as "url4".
-                    key.SetValue(String.Format("url{0}", Items.Count), Text)
+                    ' The new entry gets the first free number, so loading, which stops at the
+                    ' first gap, reads it back. With url1 to url3 stored, it is saved as "url4".
+                    Dim n As Integer = 1
+                    While key.GetValue(String.Format("url{0}", n)) IsNot Nothing
+                        n += 1
+                    End While
+                    key.SetValue(String.Format("url{0}", n), Text)
                 End If
             Catch errSetMRUData As Exception
                 ' Ignore errors here

@@ -22,9 +22,9 @@ Namespace CustomControls
          Dim _mruRegistryKey As RegistryKey = Nothing
          Select Case _mruKeyHive
             Case MRUKeyHive.LocalMachine
-               _mruRegistryKey = Registry.LocalMachine.OpenSubKey(_mruKey, writable)
+               _mruRegistryKey = If(writable, Registry.LocalMachine.CreateSubKey(_mruKey), Registry.LocalMachine.OpenSubKey(_mruKey, False))
             Case MRUKeyHive.CurrentUser
-               _mruRegistryKey = Registry.CurrentUser.OpenSubKey(_mruKey, writable)
+               _mruRegistryKey = If(writable, Registry.CurrentUser.CreateSubKey(_mruKey), Registry.CurrentUser.OpenSubKey(_mruKey, False))
          End Select
          Return _mruRegistryKey
       End Function
@@ -51,7 +51,7 @@ Namespace CustomControls
                ' Reads url1, url2, … in order. A missing name returns the emptyValue object
                ' itself, so the reference test stops at the first gap in the numbering.
                While (InlineAssignHelper(value, mruKey.GetValue(String.Format(keyFormat, count), emptyValue)) IsNot emptyValue)
-                  Items.Add(value)
+                  If Items.IndexOf(value) = -1 Then Items.Add(value)
                   count += 1
                End While
             End If
@@ -110,9 +110,13 @@ Namespace CustomControls
             Try
                mruKey = GetMRUKey(True)
                If Not mruKey Is Nothing Then
-                  ' Items.Count is taken after the Add, so the name continues the numbering. For
-                  ' example, url1 to url3 already loaded gives url4.
-                  mruKey.SetValue(String.Format("url{0}", Items.Count), Text)
+                  ' The first free number is taken, so loading, which stops at the first gap,
+                  ' reads it back. For example, url1 to url3 already stored gives url4.
+                  Dim n As Integer = 1
+                  While mruKey.GetValue(String.Format("url{0}", n)) IsNot Nothing
+                     n += 1
+                  End While
+                  mruKey.SetValue(String.Format("url{0}", n), Text)
                End If
             Catch ex As Exception
                TraceIgnoredError(ex)
