@@ -505,6 +505,12 @@ Public Class LabelDataGallanex
         RefreshUI(sender)
     End Sub
 
+    Private Function FormatNumericText(ByVal text As String) As String
+        Dim numericValue As Decimal = Convert.ToDecimal(text)
+        If numericValue = Decimal.Truncate(numericValue) Then Return Convert.ToInt32(numericValue).ToString(Me.FormatString)
+        Return numericValue.ToString(Me.FormatString)
+    End Function
+
     Private Sub RefreshUI(ByVal sender As Object)
 
         Try
@@ -514,8 +520,8 @@ Public Class LabelDataGallanex
                     Me.Text = ACTFieldDescriptor.GetValue(EntityBindingSource.Current)
                     If Me.FormatString <> String.Empty Then
 
-                        ' A value that does not convert keeps its raw text. For example, a Numeric
-                        ' "12.5" fails Convert.ToInt32 and is shown unformatted. Text fields are
+                        ' A value that does not convert keeps its raw text. For example, a Float
+                        ' "abc" fails Convert.ToDouble and is shown unformatted. Text fields are
                         ' never formatted.
                         Try
                             Select Case ACTFieldDescriptor.ACTFieldType
@@ -528,7 +534,7 @@ Public Class LabelDataGallanex
                                 Case Act.Framework.Database.FieldDataType.Money
                                     Me.Text = Convert.ToDecimal(Me.Text).ToString(Me.FormatString)
                                 Case Act.Framework.Database.FieldDataType.Numeric
-                                    Me.Text = Convert.ToInt32(Me.Text).ToString(Me.FormatString)
+                                    Me.Text = FormatNumericText(Me.Text)
 
                             End Select
                         Catch ex As Exception
@@ -577,7 +583,7 @@ Public Class LabelDataGallanex
                                         Case Act.Framework.Database.FieldDataType.Money
                                             Me.Text = Convert.ToDecimal(Me.Text).ToString(Me.FormatString)
                                         Case Act.Framework.Database.FieldDataType.Numeric
-                                            Me.Text = Convert.ToInt32(Me.Text).ToString(Me.FormatString)
+                                            Me.Text = FormatNumericText(Me.Text)
                                     End Select
                                 Catch ex As Exception
 

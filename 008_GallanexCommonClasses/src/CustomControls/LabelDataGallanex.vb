@@ -290,6 +290,12 @@ Public Class LabelDataGallanex
         RefreshUI(sender)
     End Sub
 
+    Private Function FormatNumericText(ByVal text As String) As String
+        Dim numericValue As Decimal = Convert.ToDecimal(text)
+        If numericValue = Decimal.Truncate(numericValue) Then Return Convert.ToInt32(numericValue).ToString(Me.FormatString)
+        Return numericValue.ToString(Me.FormatString)
+    End Function
+
     ''' <summary>
     ''' Resolves the field descriptor from ACTField on the first call and reuses it on later calls.
     ''' Any exception is logged and not rethrown.
@@ -315,9 +321,9 @@ Public Class LabelDataGallanex
                                 Case FieldDataType.Currency
                                     Me.Text = Convert.ToDecimal(Me.Text).ToString(Me.FormatString)
                                 Case FieldDataType.Number
-                                    ' Text such as "12.5", or a value beyond the Int32 range,
-                                    ' fails to convert here and is left unformatted.
-                                    Me.Text = Convert.ToInt32(Me.Text).ToString(Me.FormatString)
+                                    ' Text such as "abc", or a whole value beyond the Int32
+                                    ' range, fails to convert here and is left unformatted.
+                                    Me.Text = FormatNumericText(Me.Text)
                             End Select
                         Catch ex As Exception
 
@@ -363,7 +369,7 @@ Public Class LabelDataGallanex
                                     Case FieldDataType.Currency
                                         Me.Text = Convert.ToDecimal(Me.Text).ToString(Me.FormatString)
                                     Case FieldDataType.Number
-                                        Me.Text = Convert.ToInt32(Me.Text).ToString(Me.FormatString)
+                                        Me.Text = FormatNumericText(Me.Text)
                                 End Select
                             Catch ex As Exception
 
