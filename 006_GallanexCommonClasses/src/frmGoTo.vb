@@ -463,13 +463,11 @@ Public Class frmGoTo
             End If
 
             If e.KeyCode = Keys.C And e.Modifiers = Keys.Control Then
-                ' Clipboard.SetText throws on an empty string, so copying with nothing selected
-                ' ends in the logged exception.
-                Clipboard.SetText(cboLookupText.SelectedText)
+                If cboLookupText.SelectedText <> String.Empty Then Clipboard.SetText(cboLookupText.SelectedText)
                 e.Handled = True
             End If
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                Clipboard.SetText(cboLookupText.SelectedText)
+                If cboLookupText.SelectedText <> String.Empty Then Clipboard.SetText(cboLookupText.SelectedText)
                 Dim currPos As Int32 = cboLookupText.SelectionStart
                 cboLookupText.Text = cboLookupText.Text.Remove(currPos, cboLookupText.SelectionLength)
                 cboLookupText.SelectionStart = currPos

@@ -489,12 +489,12 @@ Public Class frmLookup
             End If
 
             If e.KeyCode = Keys.C And e.Modifiers = Keys.Control Then
-                Clipboard.SetText(Me.cboLookupText.SelectedText)
+                If Me.cboLookupText.SelectedText <> String.Empty Then Clipboard.SetText(Me.cboLookupText.SelectedText)
                 e.Handled = True
             End If
 
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                Clipboard.SetText(Me.cboLookupText.SelectedText)
+                If Me.cboLookupText.SelectedText <> String.Empty Then Clipboard.SetText(Me.cboLookupText.SelectedText)
                 Dim Indx As Integer = Me.cboLookupText.SelectionStart
                 Me.cboLookupText.Text = Me.cboLookupText.Text.Remove(Indx, Me.cboLookupText.SelectionLength)
                 Me.cboLookupText.SelectionStart = Indx

@@ -137,7 +137,7 @@ Friend Class GetDLLFilenName
         Try
             Dim strPath As String = Application.StartupPath
             strPath &= "\Plugins\"
-            Dim _diagDLLFileName As New OpenFileDialog()
+            Using _diagDLLFileName As New OpenFileDialog()
             _diagDLLFileName.Filter = "DLL Files(*.DLL)|*.DLL"
             _diagDLLFileName.Title = "Gallanex.UI.Impact.v5"
             _diagDLLFileName.InitialDirectory = strPath
@@ -154,6 +154,7 @@ Friend Class GetDLLFilenName
                 ' Cancel and errors both yield an empty string.
                 Return String.Empty
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "ACTCustomTableFieldList:GetStandardValues")

@@ -799,7 +799,7 @@ Namespace CustomControls
 
                 If e.KeyCode = System.Windows.Forms.Keys.X And e.Modifiers = Keys.Control Then
                     'ctrl+x
-                    Clipboard.SetText(SelectedText)
+                    If SelectedText <> String.Empty Then Clipboard.SetText(SelectedText)
                     Dim StartBeforeDelete As Integer = SelectionStart
                     If SelectedText.Length Then Text = Text.Remove(SelectionStart, SelectionLength)
                     SelectionStart = StartBeforeDelete

@@ -40,12 +40,12 @@ Namespace CustomControls
                     e.Handled = True
                 End If
                 If (e.KeyCode = Keys.X And e.Modifiers = Keys.Control) Then
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then Clipboard.SetText(Me.SelectedText)
                     ' Saved before the text changes, because assigning Text moves the caret. The
                     ' caret is then put back where the cut selection began.
                     Dim рСтартПозиция As Integer = Me.SelectionStart
-                    ' With nothing selected the text is left as it is, and only the clipboard call
-                    ' and the caret reset happen.
+                    ' With nothing selected the text and the clipboard are left as they are, and
+                    ' only the caret reset happens.
                     If Me.SelectedText.Length <> 0 Then
                         Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     End If
@@ -346,7 +346,7 @@ Namespace CustomControls
                 ' The trailing backslash makes the prefix test below match only files inside the
                 ' Plugins folder, not a sibling folder whose name starts with "Plugins".
                 Dim strPA As String = Windows.Forms.Application.StartupPath + "\Plugins\"
-                Dim oFile As New OpenFileDialog
+                Using oFile As New OpenFileDialog
                 oFile.Filter = "DLL Files(*.DLL)|*.DLL"
                 oFile.Title = "Gallanex.UI.Impact.v11"
                 oFile.InitialDirectory = strPA
@@ -363,6 +363,7 @@ Namespace CustomControls
                 Else
                     Return String.Empty
                 End If
+                End Using
 
             Catch ex As Exception : LogError.Write(ex, "ACTCustomTableFieldList:GetStandardValues")
             End Try

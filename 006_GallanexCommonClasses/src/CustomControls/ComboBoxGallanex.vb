@@ -1037,7 +1037,7 @@ Public Class ComboBoxGallanex
                 e.Handled = True
             End If
             If (e.KeyCode = Keys.X) And (e.Modifiers = Keys.Control) Then
-                System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                If Me.SelectedText <> String.Empty Then System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
                 Dim i As Int32 = Me.SelectionStart
                 If Me.SelectedText.Length <> 0 Then
                     Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)

@@ -157,7 +157,7 @@ Namespace CustomControls
         Public Overloads Function GetStandardValues(ByVal context As System.ComponentModel.ITypeDescriptorContext) As String
             Try
                 Dim PluginsFolder = Application.StartupPath & "\Plugins\"
-                Dim x = New OpenFileDialog With {.Filter = "DLL Files(*.DLL)|*.DLL", .Title = "Impact Suite", .InitialDirectory = PluginsFolder}
+                Using x As New OpenFileDialog With {.Filter = "DLL Files(*.DLL)|*.DLL", .Title = "Impact Suite", .InitialDirectory = PluginsFolder}
                 If x.ShowDialog = DialogResult.OK Then
                     ' Case-insensitive prefix test. A file picked inside the plugins folder yields
                     ' just its name, such as "Tool.DLL"; anything else yields the full path.
@@ -170,6 +170,7 @@ Namespace CustomControls
                     ' A cancelled dialog gives an empty string, as does an error.
                     Return String.Empty
                 End If
+                End Using
 
             Catch ex As Exception
                 ' Errors are logged, not rethrown, and execution falls through to the empty

@@ -28,7 +28,7 @@ Namespace CustomControls
             Try
                 Dim DllPath As String = Application.StartupPath & "\Plugins\"
 
-                Dim Popup As New OpenFileDialog()
+                Using Popup As New OpenFileDialog()
                 Popup.Filter = "DLL Files(*.DLL)|*.DLL"
                 Popup.Title = "Gallanex.UI.Impact.v4"
                 Popup.InitialDirectory = DllPath
@@ -59,7 +59,7 @@ Namespace CustomControls
                     ' Cancelling returns an empty string, the same result as a logged exception.
                     Return String.Empty
                 End If
-
+                End Using
 
             Catch ex As Exception
                 LogError.Write(ex, "ACTCustomTableFieldList:GetStandardValues")

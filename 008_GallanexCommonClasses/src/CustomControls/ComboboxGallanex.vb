@@ -864,7 +864,7 @@ Namespace CustomControls
                     End If
                     e.Handled = True
                 ElseIf e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then ' Cut text
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then Clipboard.SetText(Me.SelectedText)
                     ' The caret position is saved before Text is replaced, because setting Text
                     ' resets the selection.
                     Dim CurPoint As Integer = Me.SelectionStart
