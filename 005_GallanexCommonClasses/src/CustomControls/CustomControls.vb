@@ -52,6 +52,8 @@ Namespace CustomControls
             Set(ByVal Value As Boolean)
                 _ShowClearButton = Value
                 btnClear.Text = "Clear"
+                btnClear.ResetFont()
+                btnClear.Size = New System.Drawing.Size(50, 20)
                 ' Right-aligned with an 8-pixel margin, 2 pixels from the top. On a 300-pixel-wide
                 ' panel the 50-pixel button sits at x = 242.
                 btnClear.Location = New System.Drawing.Point(Me.Width - btnClear.Width - 8, 2)
@@ -255,6 +257,9 @@ Namespace CustomControls
         Private _tooltip As String = String.Empty
         Private _ACTSecurity As String = String.Empty
         Private _ShowTabsHeader As Boolean = True
+        Private _TabsHidden As Boolean = False
+        Private _SavedItemSize As System.Drawing.Size = System.Drawing.Size.Empty
+        Private _SavedSizeMode As TabSizeMode = TabSizeMode.Normal
 
         <System.ComponentModel.Browsable(True)>
         <System.ComponentModel.Category("Custom")>
@@ -289,9 +294,19 @@ Namespace CustomControls
                 ' removing pages.
                 If Not Me.DesignMode Then
                     If value = False Then
+                        If Not _TabsHidden Then
+                            _SavedItemSize = Me.ItemSize
+                            _SavedSizeMode = Me.SizeMode
+                            _TabsHidden = True
+                        End If
                         Me.ItemSize = New System.Drawing.Size(0, 1)
                         Me.SizeMode = TabSizeMode.Fixed
                     Else
+                        If _TabsHidden Then
+                            Me.ItemSize = _SavedItemSize
+                            Me.SizeMode = _SavedSizeMode
+                            _TabsHidden = False
+                        End If
                         Me.Region = Nothing
                     End If
                     Me.Invalidate()
@@ -416,6 +431,7 @@ Namespace CustomControls
                     ' Side tabs are owner-drawn because the default rendering turns the title
                     ' sideways. With fixed sizing, 30 by 120 gives a tab about 120 pixels wide and
                     ' 30 tall.
+                    RemoveHandler DrawItem, AddressOf TabControl1_DrawItem
                     AddHandler DrawItem, AddressOf TabControl1_DrawItem
                 Else
                     ' Top and bottom alignment go back to normal sizing and system drawing, and

@@ -37,6 +37,9 @@ Namespace CustomControls
         Private _RunDesignerWizard As Boolean = True
         Private _pickList As Act.Framework.PickLists.PickList = Nothing
         Private _ShowTabsHeader As Boolean = True
+        Private _TabsHidden As Boolean = False
+        Private _SavedItemSize As System.Drawing.Size = System.Drawing.Size.Empty
+        Private _SavedSizeMode As System.Windows.Forms.TabSizeMode = System.Windows.Forms.TabSizeMode.Normal
         Property FieldPickList As Act.Framework.PickLists.PickList
             Get
                 Return _pickList
@@ -203,9 +206,19 @@ Namespace CustomControls
                 ' size mode.
                 If Not Me.DesignMode Then
                     If value = False Then
+                        If Not _TabsHidden Then
+                            _SavedItemSize = Me.ItemSize
+                            _SavedSizeMode = Me.SizeMode
+                            _TabsHidden = True
+                        End If
                         Me.ItemSize = New Size(0, 1)
                         Me.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
                     Else
+                        If _TabsHidden Then
+                            Me.ItemSize = _SavedItemSize
+                            Me.SizeMode = _SavedSizeMode
+                            _TabsHidden = False
+                        End If
                         Me.Region = Nothing
                     End If
 

@@ -44,6 +44,8 @@ Public Class GroupBoxDotNetGallanex : Inherits DevComponents.DotNetBar.Controls.
         Set(ByVal value As Boolean)
             _ShowClearButton = value
             btnClear.Text = "Clear"
+            btnClear.ResetFont()
+            btnClear.Size = New Size(50, 20)
             ' Places the button 8 pixels in from the right and 2 from the top. For example, on a
             ' 200-wide box the 50-wide button lands at X = 142.
             btnClear.Location = New System.Drawing.Point(Me.Width - btnClear.Width - 8, 2)
@@ -60,8 +62,7 @@ Public Property ShowMiniClearButton() As Boolean
         Set(ByVal value As Boolean)
             _ShowMiniClearButton = value
             ' This shrinks the shared button to a 10 x 10 "x" in a 6-point bold font.
-            ' ShowClearButton resets only the text, so this size and font stay until changed
-            ' elsewhere.
+            ' ShowClearButton sets the text, size and font back.
             btnClear.Text = "x"
             btnClear.Font = New Font(btnClear.Font.FontFamily, 6, FontStyle.Bold)
             btnClear.Width = 10
