@@ -86,7 +86,7 @@ Namespace CustomControls
             Set(ByVal value As Boolean)
                 _ShowAge = value
                 Dim isChanging As Boolean
-                isChanging = Not (Me.cboTime.Visible = _ShowAge)
+                isChanging = Not (Me.lblAge.Visible = _ShowAge)
                 If _ShowAge = False Then
                     Me.lblAge.Visible = _ShowAge
                 Else
@@ -290,7 +290,7 @@ Namespace CustomControls
                                     Me.Value = Now.Date
                                 ElseIf Me.DefaultBusinessDays Then
                                     Me.Value = DateString.GetBusinessDays(Now.Date, Me.DefaultDaystoAdd)
-                                ElseIf Me.DefaultYearstoAdd + Me.DefaultDaystoAdd + Me.DefaultMonthstoAdd > 0 Then
+                                ElseIf Me.DefaultYearstoAdd <> 0 OrElse Me.DefaultDaystoAdd <> 0 OrElse Me.DefaultMonthstoAdd <> 0 Then
                                     ' AddMonths clamps to the month's last day. Starting on 31
                                     ' January with one month and one day to add gives the last day
                                     ' of February, then the 1st of March.

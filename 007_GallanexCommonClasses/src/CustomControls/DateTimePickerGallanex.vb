@@ -113,7 +113,7 @@ Public Class DateTimePickerGallanex
         End Get
         Set(ByVal value As Boolean)
             _ShowAge = value
-            Dim isWidthChanged As Boolean = Not (cboTime.Visible = _ShowAge)
+            Dim isWidthChanged As Boolean = Not (lblAge.Visible = _ShowAge)
             If Not Me.ShowAge Then
                 Me.lblAge.Visible = _ShowAge
             Else

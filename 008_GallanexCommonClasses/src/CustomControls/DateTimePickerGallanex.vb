@@ -90,7 +90,7 @@ Namespace CustomControls
                 Me._ShowAge = Value
 
                 ' This is computed before lblAge.Visible is changed below.
-                Dim resize As Boolean = (Me.cboTime.Visible <> Me._ShowAge)
+                Dim resize As Boolean = (Me.lblAge.Visible <> Me._ShowAge)
                 'resize = True If the Time or Age labels haven't been show(yet)
                 'And the user isn't currently changing the time or age to visible.
 
@@ -300,7 +300,7 @@ Namespace CustomControls
                                     Me.Value = Now.Date
                                 ElseIf DefaultBusinessDays Then
                                     Me.Value = GetBusinessDays(Now.Date, DefaultDaystoAdd)
-                                ElseIf (DefaultYearstoAdd + DefaultDaystoAdd + DefaultMonthstoAdd) > 0 Then
+                                ElseIf DefaultYearstoAdd <> 0 OrElse DefaultDaystoAdd <> 0 OrElse DefaultMonthstoAdd <> 0 Then
                                     ' Years, then months, then days are added in that order. A
                                     ' 31st plus one month lands on the last day of a shorter month
                                     ' before the days are added, so reordering can change the
