@@ -6,6 +6,7 @@ Public Class DateTimePickerRangeCustom : Inherits usrDateTimePickerRange
 
     Public Sub New()
 
+        InitializeComponent()
 
     End Sub
 
