@@ -82,7 +82,7 @@ Namespace CustomControls
                 ' A Nothing value fails this type test and is ignored, so the current text is
                 ' kept.
                 If TypeOf value Is String Then
-                    If value.Length > MaxLength Then
+                    If MaxLength > 0 AndAlso value.Length > MaxLength Then
                         Me.Text = value.Substring(0, MaxLength)
                     Else
                         ' In DropDownList style the Text property only takes a value that matches
@@ -157,7 +157,13 @@ Namespace CustomControls
                 Return Me._EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If Me._EntityBindingSource IsNot Nothing Then
+                    RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 Me._EntityBindingSource = value
+                If value IsNot Nothing AndAlso Not DesignMode Then
+                    AddHandler value.CurrentItemChanged, AddressOf EntityChanged
+                End If
             End Set
         End Property
 
@@ -686,7 +692,7 @@ Namespace CustomControls
                                 If EntityManagerLookup Is Nothing Then
                                     EntityManagerLookup = Classes.CustomSubEntity.GetEntityManager(HostFramework, ACTLookupTable)
                                 End If
-                                If Not EntityManagerLookup Is Nothing Then
+                                If Not EntityManagerLookup Is Nothing AndAlso TypeOf Me.SelectedItem Is Gallanex.Common.Classes.Objects.ObjectNamed AndAlso TypeOf CType(Me.SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value Is Guid Then
                                     Dim FindThis As String = Split(Split(ACTLinkedFields, ";")(cnt), ":")(0)
                                     ' The selected item's Value is treated as the Guid of the
                                     ' lookup record whose field is copied.
@@ -701,8 +707,10 @@ Namespace CustomControls
                             End If
                             ' The linked value is written first, then this control's own value,
                             ' onto the record currently bound.
-                            Dim mfd As MutableEntityFieldDescriptor = SGLfld
-                            mfd.SetValue(EntityBindingSource.Current, sv)
+                            If SGLfld IsNot Nothing Then
+                                Dim mfd As MutableEntityFieldDescriptor = SGLfld
+                                mfd.SetValue(EntityBindingSource.Current, sv)
+                            End If
 
                             Dim mfd2 As MutableEntityFieldDescriptor = FieldDescriptor
                             mfd2.SetValue(EntityBindingSource.Current, Me.Value)

@@ -88,9 +88,9 @@ Namespace CustomControls
             Set(ByVal Value As String)
                 ' Nothing is ignored and leaves Text as it was.
                 If Not Value Is Nothing Then
-                    ' Text longer than MaxLength is cut, e.g. MaxLength 5 turns "Widget99" into
-                    ' "Widge".
-                    If Value.Length > Me.MaxLength Then
+                    ' Text longer than a set MaxLength is cut, e.g. MaxLength 5 turns "Widget99"
+                    ' into "Widge". A MaxLength of 0 means no limit.
+                    If Me.MaxLength > 0 AndAlso Value.Length > Me.MaxLength Then
                         Me.Text = Value.Substring(0, Me.MaxLength)
                     Else
                         Me.Text = Value
@@ -131,7 +131,9 @@ Namespace CustomControls
                 Return Me._EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If Me._EntityBindingSource IsNot Nothing Then RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 Me._EntityBindingSource = Value
+                If Value IsNot Nothing AndAlso Not DesignMode Then AddHandler Value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 
@@ -471,7 +473,7 @@ Namespace CustomControls
                             Else
                                 ' Get the entity manager for the lookup table (ACTLookupTable)
                                 If EntityManagerLookup Is Nothing Then EntityManagerLookup = CustomSubEntity.GetEntityManager(HostFramework, Me.ACTLookupTable)
-                                If Not EntityManagerLookup Is Nothing Then
+                                If Not EntityManagerLookup Is Nothing AndAlso TypeOf Me.SelectedItem Is Objects.ObjectNamed AndAlso TypeOf CType(Me.SelectedItem, Objects.ObjectNamed).Value Is Guid Then
                                     Dim SearchIn As String = Split(Split(ACTLinkedFields, ";")(cnt), ":")(0)
                                     ' This relies on the items added from the custom table, whose
                                     ' value is the row ID read back as a Guid.
@@ -484,7 +486,7 @@ Namespace CustomControls
                                 End If
                             End If
                             'Set the linked field data
-                            DirectCast(Dis, MutableEntityFieldDescriptor).SetValue(Me.EntityBindingSource.Current, LookupValue)
+                            If Not Dis Is Nothing Then DirectCast(Dis, MutableEntityFieldDescriptor).SetValue(Me.EntityBindingSource.Current, LookupValue)
                             ' The control's own field is written once per linked entry.
                             ' ResetCurrentItem then makes every control bound to the same source
                             ' reread the copied values.

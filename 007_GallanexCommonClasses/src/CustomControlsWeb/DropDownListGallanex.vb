@@ -177,7 +177,9 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
+                If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 

@@ -99,7 +99,7 @@ Public Class DropDownListGallanex
             Set(ByVal value As String)
                 ' Nothing is ignored and leaves the current text unchanged.
                 If value IsNot Nothing Then
-                    If value.Length > MaxLength Then
+                    If MaxLength > 0 AndAlso value.Length > MaxLength Then
                         Text = value.Substring(0, MaxLength)
                     Else
                         Text = value
@@ -153,7 +153,9 @@ TypeConverter(GetType(ACTTableTypeConverterWithEntity)), _
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
+                If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 
@@ -551,7 +553,7 @@ TypeConverter(GetType(ACTTableTypeConverterWithEntity)), _
                                 End If
 
 
-                                If EntityManagerLookup IsNot Nothing Then
+                                If EntityManagerLookup IsNot Nothing AndAlso TypeOf SelectedItem Is Gallanex.Common.Classes.Objects.ObjectNamed AndAlso TypeOf CType(SelectedItem, Gallanex.Common.Classes.Objects.ObjectNamed).Value Is Guid Then
                                     'get the parent in the linked field
                                     Dim fd2 As CustomEntityFieldDescriptor
                                     Dim cse As CustomSubEntityGallanex
@@ -571,7 +573,7 @@ TypeConverter(GetType(ACTTableTypeConverterWithEntity)), _
                             ' When nothing matches, parentID stays empty and the linked field is
                             ' cleared. ResetCurrentItem makes controls bound to the same record
                             ' reread the values written here.
-                            fd1.SetValue(EntityBindingSource.Current, parentID)
+                            If fd1 IsNot Nothing Then fd1.SetValue(EntityBindingSource.Current, parentID)
                             FieldDescriptor.SetValue(EntityBindingSource.Current, Value)
                             EntityBindingSource.ResetCurrentItem()
                         End If

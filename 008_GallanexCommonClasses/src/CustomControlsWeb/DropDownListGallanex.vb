@@ -194,7 +194,9 @@ Public Class DropDownListGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             _EntityBindingSource = value
+            If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf Me.EntityChanged
         End Set
     End Property
     ''' <summary>
