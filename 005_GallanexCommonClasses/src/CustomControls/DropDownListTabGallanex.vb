@@ -34,7 +34,7 @@ Namespace CustomControls
                 ' Nothing leaves the current text unchanged, and it does not clear the text.
                 If value IsNot Nothing Then
 
-                    If value.Length > MaxLength Then
+                    If MaxLength > 0 AndAlso value.Length > MaxLength Then
                         Text = value.Substring(0, MaxLength)
                     Else
                         Text = value
@@ -106,7 +106,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
+                If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 
@@ -434,9 +436,6 @@ Namespace CustomControls
         End Sub
         Friend Sub me_DropDownClosed() Handles Me.DropDownClosed
 
-            ' This runs on every close, even when the selection did not change, and it runs before
-            ' the parent fields are written.
-            EntityBindingSource.ResetBindings(True)
             If ACTLookupChangesParent Then
                 Try
                     ' When the selection's text is Nothing, the comparison below still counts it
@@ -472,6 +471,9 @@ Namespace CustomControls
                     LogError.Write(ex, "DropDownClosed:SetValue:ParentEntityID")
                 End Try
             End If
+            ' This runs on every close, even when the selection did not change, and it runs after
+            ' the parent fields are written.
+            EntityBindingSource.ResetBindings(True)
         End Sub
 
         ''' <summary>
@@ -538,7 +540,7 @@ Namespace CustomControls
                                         For Each dr As System.Data.DataRow In ds.Tables(0).Rows
                                             ' The item key is the row ID and the item text is the
                                             ' lookup field's value.
-                                            Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr("ID"), CStr(dr.Item(ACTLookupField))))
+                                            If Not dr.IsNull(ACTLookupField) Then Items.Add(New Gallanex.Common.Classes.Objects.ObjectNamed(dr("ID"), CStr(dr.Item(ACTLookupField))))
                                         Next
                                         Me.DisplayMember = "Name"
                                     End If

@@ -94,7 +94,7 @@ Namespace CustomControls
             End Get
             Set(ByVal value As String)
                 If Not value Is Nothing Then
-                    If value.Length > Me.MaxLength Then
+                    If MaxLength > 0 AndAlso value.Length > Me.MaxLength Then
                         Me.Text = value.Substring(0, MaxLength)
                     Else
                         Me.Text = value
@@ -147,7 +147,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
+                If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 
@@ -403,10 +405,6 @@ Namespace CustomControls
                 s = "DD"
             End If
 
-            ' Runs outside the Try and before the parent fields are written, so
-            ' EntityBindingSource must already be set.
-            EntityBindingSource.ResetBindings(True)
-
             If ACTLookupChangesParent Then
                 Try
                     ' With nothing selected this fails; the Catch below logs it and neither parent
@@ -439,6 +437,9 @@ Namespace CustomControls
                     LogError.Write(ex, "DropDownClosed:SetValue:ParentEntityID")
                 End Try
             End If
+            ' Runs outside the Try and after the parent fields are written, so
+            ' EntityBindingSource must already be set.
+            EntityBindingSource.ResetBindings(True)
         End Sub
 
         ''' <summary>
@@ -510,7 +511,7 @@ Namespace CustomControls
                                         For Each dt As DataRow In ds.Tables(0).Rows
                                             ' The result column is named after the unescaped field
                                             ' name, so rows are read by ACTLookupField as entered.
-                                            Me.Items.Add(New Objects.ObjectNamed(dt("ID"), dt(ACTLookupField)))
+                                            If Not dt.IsNull(ACTLookupField) Then Me.Items.Add(New Objects.ObjectNamed(dt("ID"), dt(ACTLookupField)))
                                         Next
                                         DisplayMember = "Name"
                                     End If

@@ -108,9 +108,9 @@ Public Class DropDownListTabGallanex
         Set(ByVal Value As String)
 
             ' Nothing leaves the current text unchanged; longer strings are cut to MaxLength
-            ' characters.
+            ' characters when it is set (0 means no limit).
             If Not Value Is Nothing Then
-                If Value.Length > Me.MaxLength Then
+                If Me.MaxLength > 0 AndAlso Value.Length > Me.MaxLength Then
                     Me.Text = Value.Substring(0, Me.MaxLength)
                 Else
                     Me.Text = Value
@@ -164,7 +164,9 @@ Public Class DropDownListTabGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = Value
+            If Value IsNot Nothing AndAlso Not DesignMode Then AddHandler Value.CurrentItemChanged, AddressOf EntityChanged
         End Set
     End Property
 
@@ -454,10 +456,6 @@ Public Class DropDownListTabGallanex
         If TabControlName <> String.Empty Then myTabName = "DD"
 
 
-        ' Bindings are reset before the parent link is written, so the bound record reflects the
-        ' closed selection.
-        EntityBindingSource.ResetBindings(True)
-
         ' Parent link fields change only when this flag is set; any failure is logged and not
         ' raised.
         If Me.ACTLookupChangesParent Then
@@ -491,6 +489,8 @@ Public Class DropDownListTabGallanex
             End Try
         End If
 
+        ' Bindings are reset after the parent link is written, so the bound controls show it.
+        EntityBindingSource.ResetBindings(True)
     End Sub
 
     Friend Overridable Sub RefreshUI(ByVal sender As Object)
@@ -561,7 +561,7 @@ Public Class DropDownListTabGallanex
                                     For Each row As DataRow In dataset.Tables(0).Rows
                                         ' CStr throws on a null in the lookup column, which ends
                                         ' the fill at that row and is logged by the outer Catch.
-                                        Me.Items.Add(New ObjectNamed(row.Item("ID"), CStr(row.Item(Me.ACTLookupField))))
+                                        If Not row.IsNull(Me.ACTLookupField) Then Me.Items.Add(New ObjectNamed(row.Item("ID"), CStr(row.Item(Me.ACTLookupField))))
                                     Next
                                     ' The display member is set only after rows are added and only
                                     ' when the first table exists.

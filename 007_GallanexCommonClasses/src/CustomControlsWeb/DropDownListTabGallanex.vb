@@ -186,8 +186,9 @@ Inherits System.Web.UI.WebControls.DropDownList
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
-
+            If Me._EntityBindingSource IsNot Nothing Then RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             Me._EntityBindingSource = value
+            If value IsNot Nothing AndAlso Not DesignMode Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
         End Set
     End Property
 

@@ -157,7 +157,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = Value
+                If Value IsNot Nothing AndAlso Not DesignMode Then AddHandler Value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
         <System.ComponentModel.Browsable(False)>
@@ -430,9 +432,6 @@ Namespace CustomControls
 
         Friend Sub me_DropDownClosed() Handles Me.DropDownClosed
 
-            ' This runs outside the Try, so EntityBindingSource must be set before the list can be
-            ' closed.
-            EntityBindingSource.ResetBindings(True)
             If ACTLookupChangesParent Then
                 Try
 
@@ -467,7 +466,9 @@ Namespace CustomControls
                     LogError.Write(ex, "DropDownClosed:SetValue:ParentEntityID")
                 End Try
             End If
-
+            ' This runs outside the Try and after the parent fields are written, so
+            ' EntityBindingSource must be set before the list can be closed.
+            EntityBindingSource.ResetBindings(True)
 
         End Sub
 
@@ -549,7 +550,7 @@ Namespace CustomControls
                                             ' The row ID is the first argument and the lookup
                                             ' field text is the second, which is what
                                             ' DisplayMember "Name" below shows.
-                                            Items.Add(New ObjectNamed(rw("ID"), CType(rw(ACTLookupField), String)))
+                                            If Not rw.IsNull(ACTLookupField) Then Items.Add(New ObjectNamed(rw("ID"), CType(rw(ACTLookupField), String)))
                                         Next
 
                                         DisplayMember = "Name"

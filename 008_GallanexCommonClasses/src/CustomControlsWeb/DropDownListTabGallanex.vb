@@ -218,7 +218,9 @@ Public Class DropDownListTabGallanex
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = Value
+                If Value IsNot Nothing AndAlso Not DesignMode Then AddHandler Value.CurrentItemChanged, AddressOf EntityChanged
             End Set
         End Property
 
