@@ -121,6 +121,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
 
                 If Not value Is Nothing Then
@@ -236,6 +239,7 @@ Namespace CustomControls
         End Property
 
 
+        Private _CodeSnippet As String = String.Empty
         <Category("Custom"), _
         Browsable(True), _
         Description("Open the code editor."), _
@@ -243,10 +247,10 @@ Namespace CustomControls
         GetType(System.Drawing.Design.UITypeEditor))> _
         Public Property CodeSnippet() As String
             Get
-                Return _ACTSecurity
+                Return _CodeSnippet
             End Get
             Set(ByVal value As String)
-                _ACTSecurity = value
+                _CodeSnippet = value
             End Set
         End Property
 
@@ -402,12 +406,12 @@ Namespace CustomControls
             Try
 
                 Dim openFileDialog1 As New OpenFileDialog()
-                ' An empty field starts the dialog in DefaultPath; otherwise the current text is
-                ' used as the starting folder.
+                ' An empty field starts the dialog in DefaultPath; otherwise the folder of the
+                ' current path is used as the starting folder.
                 If Me.Text = String.Empty Then
                     openFileDialog1.InitialDirectory = DefaultPath
                 Else
-                    openFileDialog1.InitialDirectory = Me.Text
+                    openFileDialog1.InitialDirectory = System.IO.Path.GetDirectoryName(Me.Text)
                 End If
 
                 If openFileDialog1.ShowDialog() = DialogResult.OK Then
@@ -501,6 +505,7 @@ Namespace CustomControls
                                 End If
 
                                 Hist.ActivityClearedId = Nothing
+                                Hist.HistoryType = HistType
                                 Hist.StartTime = DateTime.Now()
                                 Hist.EndTime = DateTime.Now()
                                 Hist.Regarding = System.IO.Path.GetFileNameWithoutExtension(openFileDialog1.FileName)

@@ -33,6 +33,7 @@ Namespace CustomControls
         Private _ACTisRemovable As Boolean = True
         Private _ACTFieldType As Act.Framework.Database.FieldDataType
         Private _ACTSecurity As String = String.Empty
+        Private _CodeSnippet As String = String.Empty
 
 
 #End Region
@@ -112,10 +113,10 @@ Namespace CustomControls
         <Description("Open the code editor.")> _
         Public Property CodeSnippet() As String
             Get
-                Return _ACTSecurity
+                Return _CodeSnippet
             End Get
             Set(ByVal Value As String)
-                _ACTSecurity = Value
+                _CodeSnippet = Value
             End Set
         End Property
 

@@ -33,6 +33,7 @@ Public Class FilePickerGallanex
     Private _ACTisRemovable As Boolean = True
     Private _ACTFieldType As Act.Framework.Database.FieldDataType
     Private _ACTSecurity As String = String.Empty
+    Private _CodeSnippet As String = String.Empty
     Private _defaultPath As String = String.Empty
 
     Friend WithEvents btn As New System.Windows.Forms.Button
@@ -130,6 +131,9 @@ Public Class FilePickerGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource Is Nothing = False Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = Value
             ' Removing before adding keeps exactly one EntityChanged subscription when the same
             ' binding source is assigned again. RemoveHandler for a handler that is not attached
@@ -254,10 +258,10 @@ Public Class FilePickerGallanex
     <System.ComponentModel.Browsable(True)> _
     Public Property CodeSnippet() As String
         Get
-            Return Me._ACTSecurity
+            Return Me._CodeSnippet
         End Get
         Set(ByVal value As String)
-            Me._ACTSecurity = value
+            Me._CodeSnippet = value
         End Set
     End Property
 
@@ -417,12 +421,12 @@ Public Class FilePickerGallanex
     Private Sub TextBoxFilePicker_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim FilePick As New System.Windows.Forms.OpenFileDialog
-            ' An empty box starts the dialog in DefaultPath; otherwise it starts from the current
-            ' value.
+            ' An empty box starts the dialog in DefaultPath; otherwise it starts from the folder of
+            ' the current value.
             If Me.Text = String.Empty Then
                 FilePick.InitialDirectory = Me.DefaultPath
             Else
-                FilePick.InitialDirectory = Me.Text
+                FilePick.InitialDirectory = System.IO.Path.GetDirectoryName(Me.Text)
             End If
             If FilePick.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' isLinked is set here, before the length check below, so it changes even if the

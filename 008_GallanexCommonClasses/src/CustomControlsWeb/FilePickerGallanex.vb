@@ -39,6 +39,7 @@ Public Class FilePickerGallanex
         Private _ACTisRemovable As Boolean = True
         Private _ACTFieldType As FieldDataType
         Private _ACTSecurity As String = String.Empty
+        Private _CodeSnippet As String = String.Empty
 #End Region
         <Browsable(False)> _
         Public ReadOnly Property ACTFieldType() As FieldDataType
@@ -101,12 +102,10 @@ Public Class FilePickerGallanex
         <Description("Open the code editor.")> _
         Public Property CodeSnippet() As String
             Get
-                ' Reads and writes the same field as ACTSecurity, so setting either one changes
-                ' both.
-                Return _ACTSecurity
+                Return _CodeSnippet
             End Get
             Set(ByVal Value As String)
-                _ACTSecurity = Value
+                _CodeSnippet = Value
 
             End Set
         End Property
