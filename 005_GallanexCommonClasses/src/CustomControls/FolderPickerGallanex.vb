@@ -134,6 +134,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler CType(_EntityBindingSource, BindingSource).CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = Value
                 ' The handler is removed before it is added, so assigning the same source twice
                 ' still leaves one subscription.
@@ -205,7 +208,7 @@ Namespace CustomControls
 
         Private Sub TextBoxFOlderPicker_ButtonClick(sender As Object, e As EventArgs)
             Try
-                Dim FolderDialog As New FolderBrowserDialog
+                Using FolderDialog As New FolderBrowserDialog
                 ' An empty box opens the dialog at DefaultPath. Otherwise the dialog starts from
                 ' the current text.
                 If Me.Text = String.Empty Then
@@ -223,6 +226,7 @@ Namespace CustomControls
                         Me.Text = FolderDialog.SelectedPath
                     End If
                 End If
+                End Using
 
             Catch ex As Exception
                 LogError.Write(ex, "TextBoxFolderPicker_ButtonClick")

@@ -99,6 +99,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Removing before adding keeps EntityChanged attached once, even when the same
@@ -260,11 +261,12 @@ Namespace CustomControls
         ''' </summary>
         Private Sub TextBoxFOlderPicker_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
             Try
-                Dim FBD As New FolderBrowserDialog
+                Using FBD As New FolderBrowserDialog
                 If Me.Text = String.Empty Then FBD.SelectedPath = DefaultPath Else FBD.SelectedPath = Me.Text
                 If FBD.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Me.Text = FBD.SelectedPath
                 End If
+                End Using
             Catch ex As Exception
                 LogError.Write(ex, "TextBoxFolderPicker_ButtonClick")
             End Try

@@ -138,9 +138,10 @@ Public Class FolderPickerGallanex
     ''' </summary>
     Private Sub TextBoxFOlderPicker_ButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim FrmFolderPicker As New FolderBrowserDialog
-            If FrmFolderPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
-            End If
+            Using FrmFolderPicker As New FolderBrowserDialog
+                If FrmFolderPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
+                End If
+            End Using
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "TextBoxFolderPicker_ButtonClick")

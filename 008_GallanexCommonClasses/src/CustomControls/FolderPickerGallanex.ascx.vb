@@ -125,6 +125,9 @@ Public Class FolderPickerGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource Is Nothing = False Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = Value
             ' Removing before adding keeps one subscription when the same source is assigned
             ' twice. RemoveHandler for a handler that is not attached does nothing.
@@ -353,7 +356,7 @@ Public Class FolderPickerGallanex
 
     Private Sub TextBoxFOlderPicker_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim FolderPick As New System.Windows.Forms.FolderBrowserDialog
+            Using FolderPick As New System.Windows.Forms.FolderBrowserDialog
 
             ' An empty box opens at DefaultPath; otherwise it opens at the current value.
             If Me.Text = String.Empty Then
@@ -370,6 +373,7 @@ Public Class FolderPickerGallanex
                     Me.Text = FolderPick.SelectedPath
                 End If
             End If
+            End Using
         Catch ex As Exception
             ' Logged and swallowed so a failed pick never leaves the click handler.
             LogError.Write(ex, "TextBoxFolderPicker_ButtonClick")

@@ -153,10 +153,11 @@ Public Class FolderPickerGallanex
 
         Private Sub TextBoxFOlderPicker_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
             Try
-                Dim dialog As New FolderBrowserDialog
+                Using dialog As New FolderBrowserDialog
                 ' Cancelling the dialog leaves everything as it was.
                 If dialog.ShowDialog() = DialogResult.OK Then
                 End If
+                End Using
             Catch ex As Exception
                 ' Errors from the dialog are logged and swallowed, so the click never raises an
                 ' exception.
