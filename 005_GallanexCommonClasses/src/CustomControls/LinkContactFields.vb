@@ -274,6 +274,7 @@ Namespace CustomControls
                     End If
                     frmContact.cleanupMemory()
                 End If
+                frmContact.Dispose()
                 ' This runs whether or not the picker was confirmed, so the bound controls are
                 ' refreshed from the current item after every click.
                 EntityBindingSource.ResetItem(EntityBindingSource.Position)
@@ -311,6 +312,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                frmCompany.Dispose()
                 EntityBindingSource.ResetItem(EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromCompany")
@@ -345,6 +347,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                frmGroup.Dispose()
                 EntityBindingSource.ResetItem(EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromGroups")
@@ -381,6 +384,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                frmOpportunity.Dispose()
                 EntityBindingSource.ResetItem(EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromOpportunity")
@@ -434,9 +438,9 @@ Namespace CustomControls
                                                 ' with "Product " removed, so "Product Price" falls
                                                 ' back to the column "Price".
                                                 Try
-                                                    datavalue = CType(frmProduct.RowSelected.Row.Item(SourceField), String)
+                                                    datavalue = Convert.ToString(frmProduct.RowSelected.Row.Item(SourceField))
                                                 Catch ex As Exception
-                                                    datavalue = CType(frmProduct.RowSelected.Row.Item(SourceField.Replace("Product ", "")), String)
+                                                    datavalue = Convert.ToString(frmProduct.RowSelected.Row.Item(SourceField.Replace("Product ", "")))
                                                 End Try
 
 
@@ -445,7 +449,7 @@ Namespace CustomControls
                                         Else
                                             ' Outside the item editor the column name must match
                                             ' SourceField exactly, with no "Product " fallback.
-                                            Dim value = CType(frmProduct.RowSelected.Row.Item(SourceField), String)
+                                            Dim value = Convert.ToString(frmProduct.RowSelected.Row.Item(SourceField))
                                             CustomSubEntity.GetFieldDescriptorByANYString(DestinationField, EntityManager).SetValue(EntityBindingSource.Current, value)
                                         End If
 
@@ -471,6 +475,7 @@ Namespace CustomControls
                         End If
                     End If
                 End If
+                frmProduct.Dispose()
 
 
             Catch ex As Exception
@@ -509,6 +514,8 @@ Namespace CustomControls
                                         If TypeOf (Me.FindForm) Is frmSubEntityItemEditGallanexProducts Then
                                             'ok, we are setting the value from within frmsubentity
                                             CType(Me.FindForm, frmSubEntityItemEditGallanexProducts).SetValue(Me.FindForm, DestinationField, value)
+                                        Else
+                                            CustomSubEntity.GetFieldDescriptorByANYString(DestinationField, EntityManager).SetValue(EntityBindingSource.Current, value)
                                         End If
                                     Else
                                         CustomSubEntity.GetFieldDescriptorByANYString(DestinationField, EntityManager).SetValue(EntityBindingSource.Current, value)
@@ -534,6 +541,7 @@ Namespace CustomControls
                         RunMath()
                     End If
                 End If
+                frmCustomRecord.Dispose()
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromContact")
             End Try

@@ -415,6 +415,7 @@ Public Class LinkContactFields
                         entPicker.cleanupMemory()
 
                     End If
+                    entPicker.Dispose()
             End Select
 
             ' This is the commit step. With the current contact as the entity, Update saves what
@@ -619,6 +620,7 @@ Public Class LinkContactFields
                 End If
 
             End If
+            entPicker.Dispose()
 
             ' Without a binding source, every loaded view is refreshed instead of a single bound
             ' item.
@@ -666,6 +668,7 @@ Public Class LinkContactFields
                     Next
                 End If
             End If
+            entPicker.Dispose()
             ' This runs even when the picker was cancelled.
             EntityBindingSource.ResetItem(EntityBindingSource.Position)
 
@@ -706,6 +709,7 @@ Public Class LinkContactFields
                     Next
                 End If
             End If
+            entPicker.Dispose()
             ' This runs even when the picker was cancelled.
             EntityBindingSource.ResetItem(EntityBindingSource.Position)
 
@@ -751,20 +755,19 @@ Public Class LinkContactFields
                                     If TypeOf Me.FindForm Is frmSubEntityItemEditGallanexProducts Then
                                         Dim ValueSource As String = String.Empty
                                         Try
-                                            ValueSource = CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName)
+                                            ValueSource = Convert.ToString(CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName))
                                         Catch ex As Exception
                                             ' Older columns have no "Product " prefix, so a failed
                                             ' lookup of "Product Price" retries as "Price". If
                                             ' both lookups fail, the exception reaches the
                                             ' per-field catch.
-                                            ValueSource = CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName.Replace("Product ", "")) 'For Legacy Fields
+                                            ValueSource = Convert.ToString(CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName.Replace("Product ", ""))) 'For Legacy Fields
                                         End Try
 
                                         CType(Me.FindForm(), frmSubEntityItemEditGallanexProducts).SetValue(Me.FindForm(), DestinationFieldName, ValueSource)
                                     Else
-                                        ' The cell is converted to String implicitly, so a DBNull
-                                        ' cell throws and is reported for that field.
-                                        Dim ParentID As String = CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName)
+                                        ' An empty (DBNull) cell gives an empty string.
+                                        Dim ParentID As String = Convert.ToString(CType(LookupProduct.RowSelected, DataRowView).Row.Item(SourceFieldName))
                                         CustomSubEntity.GetFieldDescriptorByANYString(DestinationFieldName, EntityManager).SetValue(EntityBindingSource.Current, ParentID)
                                     End If
 
@@ -789,6 +792,7 @@ Public Class LinkContactFields
                 End If
 
             End If
+            LookupProduct.Dispose()
 
 
         Catch ex As Exception
@@ -981,6 +985,7 @@ Public Class LinkContactFields
                 End If
 
             End If
+            entPicker.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "PopulateFieldsFromContact")
         End Try
@@ -1149,6 +1154,7 @@ Public Class LinkContactFields
                 End If
 
             End If
+            entPicker.Dispose()
 
 
         Catch ex As Exception

@@ -278,6 +278,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                fp.Dispose()
                 ' This runs whether or not the picker returned OK. It refreshes the bound controls
                 ' for the current row so that values written through the field descriptors become
                 ' visible.
@@ -308,6 +309,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                fp.Dispose()
                 Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromCompany")
@@ -335,6 +337,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                fp.Dispose()
                 Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromGroups")
@@ -365,6 +368,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                fp.Dispose()
                 Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromOpportunity")
@@ -403,6 +407,7 @@ Namespace CustomControls
                         Next
                     End If
                 End If
+                fp.Dispose()
                 Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
             Catch ex As Exception
                 LogError.Write(ex, "PopulateFieldsFromCustomTable")

@@ -400,6 +400,7 @@ Public Class LinkContactFields
 
                 End If
             End If
+            f.Dispose()
 
             ' Runs even when the picker was cancelled, so the bound controls always re-read the
             ' current row. With no binding source it throws, and the error is only logged.
@@ -451,6 +452,7 @@ Public Class LinkContactFields
 
                 End If
             End If
+            f.Dispose()
 
             Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
 
@@ -500,6 +502,7 @@ Public Class LinkContactFields
 
                 End If
             End If
+            f.Dispose()
 
             Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
 
@@ -549,6 +552,7 @@ Public Class LinkContactFields
 
                 End If
             End If
+            f.Dispose()
 
             Me.EntityBindingSource.ResetItem(Me.EntityBindingSource.Position)
 
@@ -605,9 +609,9 @@ Public Class LinkContactFields
                                         ' If the column is not found, the name is retried with
                                         ' "Product " removed, so "Product Price" becomes "Price".
                                         ' This fallback exists only on the products edit form.
-                                        fld1 = TryCast(f.RowSelected, DataRowView).Row(sourcefield)
+                                        fld1 = Convert.ToString(TryCast(f.RowSelected, DataRowView).Row(sourcefield))
                                     Catch ex As Exception
-                                        fld1 = TryCast(f.RowSelected, DataRowView).Row(sourcefield.Replace("Product ", ""))
+                                        fld1 = Convert.ToString(TryCast(f.RowSelected, DataRowView).Row(sourcefield.Replace("Product ", "")))
                                     End Try
 
                                     ' On that form the value goes through the form's SetValue, not
@@ -616,7 +620,7 @@ Public Class LinkContactFields
 
                                 Else
                                     'get value from ACT
-                                    rowValue = TryCast(f.RowSelected, DataRowView).Row(sourcefield)
+                                    rowValue = Convert.ToString(TryCast(f.RowSelected, DataRowView).Row(sourcefield))
 
                                     'now write value
                                     GetFieldDescriptorByANYString(destinationfield, Me.EntityManager).SetValue(Me.EntityBindingSource.Current, rowValue)
@@ -643,6 +647,7 @@ Public Class LinkContactFields
                     End If
                 End If
             End If
+            f.Dispose()
 
 
         Catch ex As Exception
@@ -710,6 +715,7 @@ Public Class LinkContactFields
                 End If
 
             End If
+            f.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "PopulateFieldsFromContact")
