@@ -115,6 +115,7 @@ Namespace CustomControls
             Return _EntityBindingSource
          End Get
          Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If value IsNot Nothing Then
                ' The handler is removed before it is added, so assigning the same source again

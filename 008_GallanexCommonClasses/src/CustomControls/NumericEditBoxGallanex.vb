@@ -128,6 +128,7 @@ Public Class NumericEditBoxGallanex
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             Me._EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing before adding means assigning the same source twice leaves one

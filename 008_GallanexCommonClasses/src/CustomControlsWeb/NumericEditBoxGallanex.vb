@@ -180,6 +180,7 @@ Namespace CustomControlsWeb
             End Get
 
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps a single subscription when the same source is
