@@ -65,9 +65,9 @@ Namespace CustomControls
 
     Public Property ValueInteger() As Object
         Get
-            ' Convert.ToInt32 rounds a fractional Value half to even, so 2.5 gives 2. It throws
-            ' OverflowException above 2147483647.
-            Return Convert.ToInt32(Value)
+            ' Convert.ToInt64 rounds a fractional Value half to even, so 2.5 gives 2. It covers
+            ' the whole range up to Maximum.
+            Return Convert.ToInt64(Value)
         End Get
         Set(ByVal newValue As Object)
             ' A database null shows as 0, and Nothing also becomes 0 through Convert.ToDecimal. A
@@ -211,6 +211,9 @@ Namespace CustomControls
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
             ' Removing before adding keeps the handler registered only once, even when the same
             ' source is assigned repeatedly.

@@ -55,9 +55,9 @@ Namespace CustomControls
         End Property
         Public Property ValueInteger()
             Get
-                ' CInt rounds half to even, so 2.5 gives 2. It throws OverflowException above
-                ' 2,147,483,647, which Maximum still allows.
-                Return CInt(Me.Value)
+                ' CLng rounds half to even, so 2.5 gives 2. It covers the whole range up to
+                ' Maximum.
+                Return CLng(Me.Value)
             End Get
             Set(value)
                 ' DBNull becomes 0. Other values go through CDec, and a result outside Minimum
@@ -156,6 +156,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
 
                 If value IsNot Nothing Then

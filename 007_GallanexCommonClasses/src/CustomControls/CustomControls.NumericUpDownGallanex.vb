@@ -45,10 +45,9 @@ Namespace CustomControls
       ''' </summary>
       Public Property ValueInteger As Object
          Get
-            ' Convert.ToInt32 rounds half to even, so 2.5 reads as 2 and 3.5 reads as 4. Anything
-            ' above 2,147,483,647 throws OverflowException, even though Maximum allows up to
-            ' 4,294,967,296.
-            Return Convert.ToInt32(Value)
+            ' Convert.ToInt64 rounds half to even, so 2.5 reads as 2 and 3.5 reads as 4. It covers
+            ' the whole range up to Maximum (4,294,967,296).
+            Return Convert.ToInt64(Value)
          End Get
          Set(ByVal value As Object)
             ' A database null shows as 0 instead of failing the conversion.
@@ -138,6 +137,7 @@ Namespace CustomControls
             Return _EntityBindingSource
          End Get
          Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If value IsNot Nothing Then
                ' Removing the handler first keeps repeated assignment of the same source from

@@ -13,9 +13,9 @@ Public Class NumericUpDownGallanex
 
     Public Property ValueInteger() As Object
         Get
-            ' Convert.ToInt32 rounds half to even, so 2.5 gives 2 and 3.5 gives 4. It throws
-            ' OverflowException above 2147483647, although Maximum is higher.
-            Return Convert.ToInt32(Me.Value)
+            ' Convert.ToInt64 rounds half to even, so 2.5 gives 2 and 3.5 gives 4. It covers the
+            ' whole range up to Maximum.
+            Return Convert.ToInt64(Me.Value)
         End Get
         Set(ByVal value As Object)
             ' DBNull and Nothing both end up as 0, so an empty field reads back as 0. Values below
@@ -144,6 +144,7 @@ Public Class NumericUpDownGallanex
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             Me._EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing before adding means assigning the same source twice leaves one

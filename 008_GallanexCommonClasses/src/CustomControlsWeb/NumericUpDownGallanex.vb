@@ -193,6 +193,7 @@ Namespace CustomControlsWeb
             End Get
 
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing first keeps one subscription when the same source is assigned
