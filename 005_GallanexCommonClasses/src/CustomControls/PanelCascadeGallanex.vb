@@ -74,7 +74,7 @@ Namespace CustomControls
 
         <Browsable(True)>
         <Category("Custom")>
-        <DefaultValue("c")>
+        <DefaultValue("")>
         <Description("Select the table to use in the cascading drop down.")>
         Public Property PickListTable As String
             Get

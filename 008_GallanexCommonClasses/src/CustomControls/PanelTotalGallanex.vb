@@ -255,7 +255,7 @@ Namespace CustomControls
         End Property
 
         Private _PickListTable As String = String.Empty
-        <System.ComponentModel.Description("Select the table to use in the cascading drop down."), System.ComponentModel.DefaultValue("c")> _
+        <System.ComponentModel.Description("Select the table to use in the cascading drop down."), System.ComponentModel.DefaultValue("")> _
         <System.ComponentModel.Category("Custom")> _
         <System.ComponentModel.Browsable(True)> _
         Public Property PickListTable() As String
