@@ -155,6 +155,7 @@ Public Class PictureBoxGallanex
                 ' The preview box gets the same Image object as this control, not a copy.
                 pb.Image = Me.Image
                 sForm.ShowDialog()
+                sForm.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -250,6 +251,7 @@ Public Class PictureBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal bSource As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = bSource
             If Not bSource Is Nothing Then
                 ' The handler is removed before it is added, so assigning the same source twice
@@ -311,7 +313,7 @@ Public Class PictureBoxGallanex
                    MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
             ' Copy to clipboard
-            Clipboard.SetDataObject(Me.Image)
+            If Not Me.Image Is Nothing Then Clipboard.SetDataObject(Me.Image)
         End If
     End Sub
 

@@ -196,6 +196,7 @@ Namespace CustomControls
                 pic.Image = Image
 
                 RadForm.ShowDialog()
+                RadForm.Dispose()
 
             Catch ex As Exception
 
@@ -296,6 +297,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Removing first keeps a single subscription when the same source is assigned
@@ -514,7 +516,7 @@ Namespace CustomControls
 
             If MessageBox.Show("Copy image to clipboard?", "Image", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 ' Without the copy flag, the data leaves the clipboard when the application exits.
-                Clipboard.SetDataObject(Me.Image)
+                If Me.Image IsNot Nothing Then Clipboard.SetDataObject(Me.Image)
             End If
 
         End Sub

@@ -179,6 +179,7 @@ Public Class PictureBoxGallanex
                 ' The dialog shows this control's Image instance, not a copy.
                 pb.Image = Image
                 wit.ShowDialog()
+                wit.Dispose()
             End If
         Catch ex As Exception
         End Try
@@ -271,6 +272,7 @@ Public Class PictureBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing the handler before adding it means assigning the same source twice
@@ -481,7 +483,7 @@ Public Class PictureBoxGallanex
         If MessageBox.Show("Copy image to clipboard?", "Image", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
             ' The one-argument overload keeps the data on the clipboard only while this
             ' application is running.
-            System.Windows.Forms.Clipboard.SetDataObject(Me.Image)
+            If Me.Image IsNot Nothing Then System.Windows.Forms.Clipboard.SetDataObject(Me.Image)
         End If
     End Sub
 

@@ -208,6 +208,7 @@ Public Class PictureBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
 
             If value IsNot Nothing Then

@@ -196,6 +196,7 @@ Partial Public Class PictureBoxGallanex
             ' The preview shows the same Image object as this control, not a copy.
             picPreview.Image = Me.Image
             frmPreview.ShowDialog()
+            frmPreview.Dispose()
         Catch ex As Exception
 
         End Try
@@ -283,6 +284,7 @@ Partial Public Class PictureBoxGallanex
             Return Me._EntityBindingSource
         End Get
         Set(ByVal Value As Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             Me._EntityBindingSource = Value
             If Not Value Is Nothing Then
                 ' Removing before adding means that assigning the same binding source again does
@@ -476,7 +478,7 @@ Public Property Tooltip() As String
             Dim clip As System.Drawing.Image = Me.Image
             ' SetDataObject without the copy argument keeps the image on the clipboard only while
             ' this application runs.
-            Clipboard.SetDataObject(clip)
+            If clip IsNot Nothing Then Clipboard.SetDataObject(clip)
         End If
     End Sub
 #Region "Gallanex"
