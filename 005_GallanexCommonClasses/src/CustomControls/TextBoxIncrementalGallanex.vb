@@ -349,6 +349,7 @@ Public Class TextBoxIncrementalGallanex
 #End Region '"Get"
 #Region "Set"
         Set(value As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource Is Nothing = False Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             Me._EntityBindingSource = value
             If value Is Nothing = False Then
                 ' Removing before adding keeps the handler attached once when the same source is
@@ -765,9 +766,11 @@ Public Class TextBoxIncrementalGallanex
                 Dim varTableName As String = SQL.GetViewNameCustomTable(EntityManager, varParentEntityMode, GallanexEnumorators.EntityDataMode.Basic)
                 ' Takes the largest stored value of the bound column from the entity's view. Any
                 ' "]" in the field alias is doubled so the alias stays one bracketed identifier.
-                ' The order is the column's own sort order, so a text column yields its highest
-                ' value by text comparison.
-                Dim varHigestInvoiceNumber As Object = SQL.GetHighestValue(HostFramework, "SELECT TOP 1 [" & Replace(Me.ACTField, "]", "]]") & "] FROM " & varTableName & " ORDER BY [" & Replace(Me.ACTField, "]", "]]") & "] DESC")
+                ' A text column is ordered by length first, then by text, so "10" ranks above
+                ' "9". Other columns use their own sort order.
+                Dim varOrderBy As String = "[" & Replace(Me.ACTField, "]", "]]") & "] DESC"
+                If Array.IndexOf({FieldDataType.Character, FieldDataType.Uppercase, FieldDataType.Lowercase, FieldDataType.InitialCaps, FieldDataType.String}, CType(ACTFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).ACTFieldType) >= 0 Then varOrderBy = "LEN([" & Replace(Me.ACTField, "]", "]]") & "]) DESC, " & varOrderBy
+                Dim varHigestInvoiceNumber As Object = SQL.GetHighestValue(HostFramework, "SELECT TOP 1 [" & Replace(Me.ACTField, "]", "]]") & "] FROM " & varTableName & " ORDER BY " & varOrderBy)
                 ' With no rows or a null top value, counting starts from 0, so the first numeric
                 ' value is 1.
                 If varHigestInvoiceNumber Is DBNull.Value Then varHigestInvoiceNumber = 0

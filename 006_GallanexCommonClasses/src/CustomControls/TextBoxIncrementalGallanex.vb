@@ -233,6 +233,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps one handler on this source when the same source
@@ -474,10 +475,12 @@ Namespace CustomControls
                     Dim strTable As String = SQL.GetViewNameCustomTable(Me.EntityManager, strMode, GallanexEnumorators.EntityDataMode.View)
                     ' Doubling "]" keeps the field name inside its square-bracket identifier.
                     Dim strField As String = If(ACTField, String.Empty).Replace("]", "]]")
-                    ' The highest existing value comes from the view sorted descending. For a text
-                    ' column the sort is lexical, so "9" outranks "10". An empty view yields
+                    ' The highest existing value comes from the view sorted descending. A text
+                    ' column is ordered by length first, so "10" outranks "9". An empty view yields
                     ' DBNull.
-                    Dim highest As Object = SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & strField & "] FROM " & strTable & " ORDER BY [" & strField & "] DESC")
+                    Dim strOrder As String = "[" & strField & "] DESC"
+                    If Array.IndexOf({FieldDataType.Character, FieldDataType.Uppercase, FieldDataType.Lowercase, FieldDataType.InitialCaps}, ACTFieldDescriptor.ACTFieldType) >= 0 Then strOrder = "LEN([" & strField & "]) DESC, " & strOrder
+                    Dim highest As Object = SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & strField & "] FROM " & strTable & " ORDER BY " & strOrder)
                     ' With no rows the sequence starts from 0, so the first generated number is 1.
                     If highest Is DBNull.Value Then highest = 0
 

@@ -288,10 +288,11 @@ Public Class TextBoxIncrementalGallanex
 
             ' Closing brackets in the field name are doubled so the name stays inside its
             ' bracketed identifier. Sorting descending and taking TOP 1 returns the highest stored
-            ' value.
+            ' value; a text column is ordered by length first, so "10" ranks above "9".
+            Dim OrderBy As String = "[" & ACTField.Replace("]", "]]") & "] DESC"
+            If Array.IndexOf({FieldDataType.Character, FieldDataType.Uppercase, FieldDataType.Lowercase, FieldDataType.InitialCaps}, ACTFieldDescriptor.ACTFieldType) >= 0 Then OrderBy = "LEN([" & ACTField.Replace("]", "]]") & "]) DESC, " & OrderBy
             Dim value As Object = SQL.GetHighestValue(HostFramework, "SELECT TOP 1 [" & _
-                        ACTField.Replace("]", "]]") & "] FROM " & ViewName & " ORDER BY [" & _
-                        ACTField.Replace("]", "]]") & "] DESC")
+                        ACTField.Replace("]", "]]") & "] FROM " & ViewName & " ORDER BY " & OrderBy)
             ' With no rows or a null top value, the base is 0, so the first number for types 7, 8
             ' and 9 is 1.
             If value Is DBNull.Value Then : value = 0 : End If
@@ -450,6 +451,7 @@ Public Class TextBoxIncrementalGallanex
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             Me._EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing before adding keeps one subscription when the same source is assigned

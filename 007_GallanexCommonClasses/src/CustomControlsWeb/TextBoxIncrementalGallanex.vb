@@ -316,9 +316,12 @@ Public Property ACTGenerateOnNew() As Boolean
         Dim strView As String = Gallanex.Common.Data.SQL.GetViewNameCustomTable(Me.EntityManager, ACTParentEntityMode, _
         Common.Utilities.GallanexEnumorators.EntityDataMode.FunctionallyRead)
 
-        ' TOP 1 with ORDER BY DESC returns the highest stored value. Any "]" in the field name is
-        ' doubled so the name stays a single bracketed identifier.
-        Dim objValue As Object = Common.Data.SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & Replace(Me.ACTField, "]", "]]") & "] FROM " & strView & " ORDER BY [" & Replace(Me.ACTField, "]", "]]") & "] DESC")
+        ' TOP 1 with ORDER BY DESC returns the highest stored value; a text column is ordered by
+        ' length first, so "10" ranks above "9". Any "]" in the field name is doubled so the name
+        ' stays a single bracketed identifier.
+        Dim strOrderBy As String = "[" & Replace(Me.ACTField, "]", "]]") & "] DESC"
+        If Array.IndexOf({FieldDataType.Character, FieldDataType.Uppercase, FieldDataType.Lowercase, FieldDataType.InitialCaps}, CType(Me.ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType) >= 0 Then strOrderBy = "LEN([" & Replace(Me.ACTField, "]", "]]") & "]) DESC, " & strOrderBy
+        Dim objValue As Object = Common.Data.SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & Replace(Me.ACTField, "]", "]]") & "] FROM " & strView & " ORDER BY " & strOrderBy)
 
         ' An empty table, or a highest value of NULL, counts as 0, so the first generated number
         ' is 1.
@@ -442,6 +445,7 @@ Public Property ACTGenerateOnNew() As Boolean
       Return _EntityBindingSource
     End Get
     Set(ByVal Value As System.Windows.Forms.BindingSource)
+      If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
       _EntityBindingSource = Value
       If Not Value Is Nothing Then
         ' Remove before add, so that assigning the same source twice does not attach EntityChanged

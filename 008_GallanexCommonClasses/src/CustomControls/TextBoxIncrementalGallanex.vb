@@ -287,7 +287,11 @@ Public Class TextBoxIncrementalGallanex
                 ' Doubling "]" keeps the field name inside its bracket quoting. TOP 1 with a
                 ' descending sort returns the highest stored value. The view name is inserted as
                 ' returned.
-                Dim result As Object = SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & fieldName & "] FROM " & view & " ORDER BY [" & fieldName & "] DESC")
+                ' A text column is ordered by length first, then by text, so "10" ranks above
+                ' "9".
+                Dim orderBy As String = "[" & fieldName & "] DESC"
+                If Array.IndexOf({Database.FieldDataType.Character, Database.FieldDataType.Uppercase, Database.FieldDataType.Lowercase, Database.FieldDataType.InitialCaps}, CType(Me.ACTFieldDescriptor, CustomEntityFieldDescriptor).ACTFieldType) >= 0 Then orderBy = "LEN([" & fieldName & "]) DESC, " & orderBy
+                Dim result As Object = SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & fieldName & "] FROM " & view & " ORDER BY " & orderBy)
                 ' A DBNull highest value is treated as 0, so numbering starts at 1.
                 If result Is DBNull.Value Then
                     result = 0
@@ -433,6 +437,7 @@ _Utilities.LogError.Write(ex, "GenerateIncrementalText")
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing the handler before adding it keeps a repeated assignment of the same

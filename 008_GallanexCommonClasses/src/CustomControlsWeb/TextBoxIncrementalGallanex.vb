@@ -292,7 +292,11 @@ Public Class TextBoxIncrementalGallanex
                 ' Doubling each closing bracket escapes it inside a bracket-quoted SQL Server
                 ' identifier, so a field alias containing "]" cannot end the quoting early.
                 Dim fieldName As String = Me.ACTField.Replace("]", "]]")
-                Dim result As Object = Data.SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & fieldName & "] FROM " & ViewNameCustomTable & " ORDER BY [" & fieldName & "] DESC")
+                ' A text column is ordered by length first, then by text, so "10" ranks above
+                ' "9".
+                Dim orderBy As String = "[" & fieldName & "] DESC"
+                If Array.IndexOf({Database.FieldDataType.Character, Database.FieldDataType.Uppercase, Database.FieldDataType.Lowercase, Database.FieldDataType.InitialCaps}, ACTFieldDescriptor.ACTFieldType) >= 0 Then orderBy = "LEN([" & fieldName & "]) DESC, " & orderBy
+                Dim result As Object = Data.SQL.GetHighestValue(Me.HostFramework, "SELECT TOP 1 [" & fieldName & "] FROM " & ViewNameCustomTable & " ORDER BY " & orderBy)
 
                 ' An empty table yields DBNull, so it counts as 0 and the first generated number
                 ' is 1.
@@ -395,6 +399,7 @@ Public Class TextBoxIncrementalGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
 
             If Not value Is Nothing Then
