@@ -53,7 +53,7 @@ Namespace CustomControls
 
             End Get
             Set(newValue)
-                Me.Text = newValue.ToString()
+                Me.Text = If(newValue Is Nothing, String.Empty, newValue.ToString())
 
                 ' The required-field lookup needs the framework, entity descriptor and field
                 ' descriptor, so the check waits until all three are set.
@@ -156,6 +156,9 @@ Namespace CustomControls
         <Browsable(False)>
         Public Property EntityBindingSource As System.Windows.Forms.BindingSource
             Set(value As System.Windows.Forms.BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
                 ' Removing before adding keeps a single subscription when the same source is
                 ' assigned again.

@@ -53,8 +53,8 @@ Namespace CustomControls
             End Get
 
             Set(value As Object)
-                ' The value must not be Nothing, because ToString is called on it.
-                Text = value.ToString
+                ' Nothing (what an empty box reads back as) clears the box.
+                Text = If(value Is Nothing, String.Empty, value.ToString)
                 ' The empty-field check runs only after the host, entity and field descriptors are
                 ' all set, because SetErrorProvider needs all three to resolve the field.
                 If Me.HostFramework IsNot Nothing And Me.EntityDescriptor IsNot Nothing And Me.ACTFieldDescriptor IsNot Nothing Then
@@ -163,6 +163,7 @@ Namespace CustomControls
             Set(value As BindingSource)
                 ' The handler is removed before it is added, so assigning the same BindingSource
                 ' again leaves one subscription and RefreshUI runs once per CurrentItemChanged.
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
@@ -428,6 +429,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
@@ -562,9 +564,8 @@ Namespace CustomControls
             End Get
 
             Set(value As Object)
-                ' DBNull.Value clears the box. Any other value must not be Nothing, because
-                ' ToString is called on it.
-                If value Is DBNull.Value Then
+                ' DBNull.Value and Nothing clear the box.
+                If value Is DBNull.Value OrElse value Is Nothing Then
                     Text = ""
                 Else
 

@@ -292,6 +292,7 @@ Public Class TextBoxLinkedGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             _EntityBindingSource = Value
             If Value Is Nothing = False Then
                 ' Removing before adding keeps a single subscription when the same source is
@@ -804,6 +805,7 @@ Public Class TextBoxMultiLineGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             _EntityBindingSource = Value
             If Value Is Nothing = False Then
                 ' Remove then add, so assigning one source repeatedly keeps a single subscription.
