@@ -109,7 +109,7 @@ Partial Public Class CustomSubEntity
             If cParentEntityManager IsNot Nothing Then
 
                 Try
-                    ' A sParentEntityID that is not a GUID throws here. The empty catch below
+                    ' A sParentEntityID that is not a GUID throws here. The catch below logs and
                     ' absorbs it, so the function returns Nothing instead of raising.
                     Dim ID As New System.Guid(sParentEntityID)
                     oCriteria(0) = FilterCriteria(cParentEntityManager, "ID", ComparisonFilterCriteria.Operation.Equals, New System.Guid(sParentEntityID))
@@ -163,7 +163,7 @@ Partial Public Class CustomSubEntity
                         Next
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "GetValueFromParent")
                 End Try
             End If
         End If
@@ -420,7 +420,7 @@ Partial Public Class CustomSubEntity
                     sAlias = cDesc.DisplayName
                 End If
 				Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, cDesc.ACTFieldType, EntityManager.ManagedEntity.Name,
-													FieldName, sAlias, lDisplayName, lVisible, lUpdateCaption)
+													FieldName, sAlias, lDisplayName, lLocalVisible, lUpdateCaption)
 
             Next
 

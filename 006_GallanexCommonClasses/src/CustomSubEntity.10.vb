@@ -92,8 +92,8 @@ Partial Public Class CustomSubEntity
                 Try
 
                     ' Any exception inside this Try, including a malformed ID that New Guid
-                    ' cannot parse and the rethrow from the field loop, ends with the Return
-                    ' Nothing below. The caller cannot tell a failure from a missing value.
+                    ' cannot parse and the rethrow from the field loop, is logged and ends with
+                    ' the Return Nothing below.
                     Dim cTestID As Guid = New Guid(sParentEntityID)
                     criteria(0) = FilterCriteria(cParentEntityManager, "ID", ComparisonFilterCriteria.Operation.Equal, New Guid(sParentEntityID))
 
@@ -153,7 +153,7 @@ Partial Public Class CustomSubEntity
                         Next
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "GetValueFromParent")
                 End Try
 
 
@@ -451,7 +451,7 @@ Partial Public Class CustomSubEntity
                 End If
 
 
-                GridExColumnCreate(GridEx, cFieldDescriptor.ACTFieldType, EntityManager.ManagedEntity.Name, sFieldName, sGridName, sCaption, lVisible, lUpdateCaption)
+                GridExColumnCreate(GridEx, cFieldDescriptor.ACTFieldType, EntityManager.ManagedEntity.Name, sFieldName, sGridName, sCaption, lVisibility, lUpdateCaption)
 
             Next
 

@@ -48,7 +48,7 @@ Partial Public Class CustomSubEntity
         Dim lfilterCriteria(0) As IFilterCriteria
         Try
           ' New Guid throws on a string that is not a GUID. The outer Catch then turns that into
-          ' a Nothing result.
+          ' a logged Nothing result.
           lfilterCriteria(0) = FilterCriteria(cParentEntityManager, "ID", ComparisonFilterCriteria.Operation.Equal, New Guid(sParentEntityID))
 
           Dim cEntityList As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
@@ -83,7 +83,7 @@ Partial Public Class CustomSubEntity
                       End If
                     End If
                   Catch ex As Exception
-                    ' This rethrow is still inside the outer Try. The outer Catch swallows it
+                    ' This rethrow is still inside the outer Try. The outer Catch logs it
                     ' and the function returns Nothing.
                     Throw
                   End Try
@@ -92,7 +92,7 @@ Partial Public Class CustomSubEntity
             Next
           End If
         Catch ex As Exception
-
+          LogError.Write(ex, "GetValueFromParent")
         End Try
       End If
     End If
@@ -228,7 +228,7 @@ Partial Public Class CustomSubEntity
         Else
           sDataMember = cFieldDescriptor.DisplayName
         End If
-        GridExFunctions.GridExColumnCreate(GridEx, cFieldDescriptor.ACTFieldType, EntityManager.ManagedEntity.Name, sColumnKey, sDataMember, sCaption, lVisible, lUpdateCaption)
+        GridExFunctions.GridExColumnCreate(GridEx, cFieldDescriptor.ACTFieldType, EntityManager.ManagedEntity.Name, sColumnKey, sDataMember, sCaption, lColumnVisible, lUpdateCaption)
       Next
     Catch ex As Exception
       Throw

@@ -124,7 +124,7 @@ Partial Public Class CustomSubEntity
                     lGridExDataColumn = lCustomProperty.DisplayName
                 End If
 
-                GridExFunctions.GridExColumnCreate(GridEx, lCustomProperty.ACTFieldType, EntityManager.ManagedEntity.Name, lColumnName, lGridExDataColumn, lGridExCaption, lVisible, lUpdateCaption)
+                GridExFunctions.GridExColumnCreate(GridEx, lCustomProperty.ACTFieldType, EntityManager.ManagedEntity.Name, lColumnName, lGridExDataColumn, lGridExCaption, lColumnVisible, lUpdateCaption)
             Next
 
         Catch ex As Exception

@@ -423,8 +423,8 @@ Partial Public Class CustomSubEntity
         Dim oFilterCriteria(0) As Act.Framework.IFilterCriteria
 
         Try
-          ' A malformed ID throws here. The empty Catch below swallows that error and every
-          ' other one, including the rethrow inside the loop, so any failure returns Nothing.
+          ' A malformed ID throws here. The Catch below logs that error and every other one,
+          ' including the rethrow inside the loop, and any failure returns Nothing.
           Dim oParentEntityID As New Guid(sParentEntityID)
 
           ' FilterCriteria - returns filter criteria whose value is the same type as the specified field descriptor type.
@@ -471,6 +471,7 @@ Partial Public Class CustomSubEntity
             Next
           End If
         Catch ex As Exception
+          LogError.Write(ex, "GetValueFromParent")
         End Try
       End If
     End If
