@@ -87,7 +87,7 @@ Partial Public Class CustomSubEntity
                         Case FieldDataType.Rtf
                             dtFound = "System.String"
                         Case FieldDataType.Text
-                            dtFound = "System.Int32"
+                            dtFound = "System.String"
                         Case FieldDataType.XML
                             dtFound = "System.String"
                         Case FieldDataType.Other
