@@ -30,6 +30,7 @@ Partial Public Class CustomSubEntity
         ' The array is sized before the empty check. An empty list gives a zero-length array,
         ' which the early return discards.
         Dim lCustSortCriteria(alSortKeys.Count - 1) As SortCriteria
+        Dim cIndex As Integer = 0
 
         Try
             If alSortKeys.Count = 0 Then Return Nothing
@@ -40,7 +41,7 @@ Partial Public Class CustomSubEntity
 
                     ' The column key is split at its first dot. For example, "TBL_X.NAME" gives
                     ' link table "TBL_X" and field "NAME".
-                    Dim sLinkTableName As String = mSortKey.Column.Key.Substring(0, mSortKey.Column.Key.IndexOf("."))
+                    Dim sLinkTableName As String = If(mSortKey.Column.Key.IndexOf(".") < 0, mSortKey.Column.Key, mSortKey.Column.Key.Substring(0, mSortKey.Column.Key.IndexOf(".")))
                     Dim sFieldName As String = mSortKey.Column.Key.Substring(mSortKey.Column.Key.IndexOf(".") + 1)
 
 
@@ -87,7 +88,8 @@ Partial Public Class CustomSubEntity
                         If lCustSortCriteria Is Nothing Then
                             lCustSortCriteria = {New SortCriteria(custSubEntityFieldDescriptor, IIf(mSortKey.SortOrder = SortOrder.Ascending, ListSortDirection.Ascending, ListSortDirection.Descending))}
                         Else
-                            lCustSortCriteria(0) = lItem
+                            lCustSortCriteria(cIndex) = lItem
+                            cIndex += 1
                         End If
                     Else
                         'If we had a column and we couldn't find the field descriptor then something is wrong...
@@ -121,6 +123,7 @@ Partial Public Class CustomSubEntity
                                                         cSortDirection As ListSortDirection) As SortCriteria()
         Dim lCustSortCriteria(0) As SortCriteria
         Try
+            ReDim lCustSortCriteria(cFieldNames.Length - 1)
             Dim lItem As SortCriteria
             Dim cIndex As Integer = 0
             For Each sFieldName As String In cFieldNames

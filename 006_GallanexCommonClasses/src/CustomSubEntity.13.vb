@@ -52,15 +52,16 @@ Partial Public Class CustomSubEntity
         ' alSortKeys must not be Nothing. This sizing runs before the Try, so that exception
         ' reaches the caller. An empty list gives a zero-length array and then Nothing.
         Dim oSortCriteria(alSortKeys.Count - 1) As Act.Shared.Collections.SortCriteria
+        Dim iIndex As Integer = 0
         Try
             If alSortKeys.Count = 0 Then Return Nothing
             For Each GridExSortKey As Janus.Windows.GridEX.GridEXSortKey In alSortKeys
                 Dim SortCriteria As Act.Shared.Collections.SortCriteria
                 If GridExSortKey.Column.Key IsNot Nothing Then
                     ' The key is split at its first dot into a table part and a field part, so
-                    ' "TBL.FIELD" gives t = "TBL" and d = "FIELD". A key with no dot makes
-                    ' Substring throw, and the Catch returns Nothing.
-                    Dim t As String = GridExSortKey.Column.Key.Substring(0, GridExSortKey.Column.Key.IndexOf("."))
+                    ' "TBL.FIELD" gives t = "TBL" and d = "FIELD". A key with no dot gives the
+                    ' whole key for both.
+                    Dim t As String = If(GridExSortKey.Column.Key.IndexOf(".") < 0, GridExSortKey.Column.Key, GridExSortKey.Column.Key.Substring(0, GridExSortKey.Column.Key.IndexOf(".")))
                     Dim d As String = GridExSortKey.Column.Key.Substring(GridExSortKey.Column.Key.IndexOf(".") + 1)
                     ' Lookups run in a fixed order: alias by table and field, alias by the whole
                     ' key, column name by table and field, then column name by the whole key. The
@@ -78,7 +79,8 @@ Partial Public Class CustomSubEntity
                         If oSortCriteria Is Nothing Then
                             oSortCriteria = {New Act.Shared.Collections.SortCriteria(oCustomEntityFieldDescriptor, CType(IIf(GridExSortKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, 0, 1), System.ComponentModel.ListSortDirection))}
                         Else
-                            oSortCriteria(0) = SortCriteria
+                            oSortCriteria(iIndex) = SortCriteria
+                            iIndex += 1
                         End If
                     Else
                         ' If any one grid column cannot be matched to a field, the whole sort is
@@ -108,6 +110,7 @@ Partial Public Class CustomSubEntity
     Public Shared Function GetSortCriteriaFromACTFields(ByVal cFieldNames() As String, ByVal cEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal cSortDirection As System.ComponentModel.ListSortDirection) As Act.Shared.Collections.SortCriteria()
         Dim oSortCriteria(0) As Act.Shared.Collections.SortCriteria
         Try
+            ReDim oSortCriteria(cFieldNames.Length - 1)
             Dim SortCriteria As Act.Shared.Collections.SortCriteria
             Dim i As Integer = 0
             For Each cFieldName As String In cFieldNames

@@ -75,6 +75,7 @@ Partial Public Class CustomSubEntity
         ' returns Nothing.
         Dim SortCriteria(alSortKeys.Count - 1) As SortCriteria
         Dim oNewCriteria As SortCriteria
+        Dim iIndex As Integer = 0
 
         Dim oFieldDescriptor As CustomEntityFieldDescriptor
         Dim sClientName As String
@@ -89,8 +90,8 @@ Partial Public Class CustomSubEntity
             For Each oKey In alSortKeys
                 If oKey.Column.Key IsNot Nothing Then
                     ' The key is split at its first dot: "Table.Field" gives "Table" and "Field".
-                    ' A key without a dot throws, and the catch returns Nothing.
-                    sClientName = oKey.Column.Key.Substring(0, oKey.Column.Key.IndexOf("."))
+                    ' A key without a dot gives the whole key for both.
+                    sClientName = If(oKey.Column.Key.IndexOf(".") < 0, oKey.Column.Key, oKey.Column.Key.Substring(0, oKey.Column.Key.IndexOf(".")))
                     sColumnName = oKey.Column.Key.Substring(oKey.Column.Key.IndexOf(".") + 1)
 
                     ' Lookups run in a fixed order: alias by split key, alias by whole key, column
@@ -126,7 +127,8 @@ Partial Public Class CustomSubEntity
                             cSortCriteria(0) = New SortCriteria(oFieldDescriptor, IIf(oKey.SortOrder = Janus.Windows.GridEX.SortOrder.Ascending, 0, 1))
                             SortCriteria = cSortCriteria
                         Else
-                            SortCriteria(0) = oNewCriteria
+                            SortCriteria(iIndex) = oNewCriteria
+                            iIndex += 1
                         End If
                     Else
                         SortCriteria = Nothing

@@ -243,12 +243,11 @@ Partial Public Class CustomSubEntity
         Dim cSortCol As Janus.Windows.GridEX.GridEXColumn = CType(cSortKey.Column, Janus.Windows.GridEX.GridEXColumn)
 
         ' Column keys are expected as "alias.column". For example, "REFERRAL.ID" splits into alias
-        ' "REFERRAL" and column "ID". A key with no "." makes Substring throw, and the method then
-        ' returns Nothing.
+        ' "REFERRAL" and column "ID". A key with no "." gives the whole key for both.
         If Not cSortCol.Key Is Nothing Then
 
           ' Get the alias and column from the column key
-          Dim sAlias As String = cSortCol.Key.Substring(0, cSortCol.Key.IndexOf("."))
+          Dim sAlias As String = If(cSortCol.Key.IndexOf(".") < 0, cSortCol.Key, cSortCol.Key.Substring(0, cSortCol.Key.IndexOf(".")))
           Dim sColumn As String = cSortCol.Key.Substring(cSortCol.Key.IndexOf(".") + 1)
 
           ' Look for the descriptor by alias
