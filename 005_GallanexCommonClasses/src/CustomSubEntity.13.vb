@@ -376,6 +376,10 @@ Partial Public Class CustomSubEntity
             Return bReturn
 
         Catch ex As Exception
+            Try
+                If Not String.IsNullOrEmpty(NewFolder) AndAlso System.IO.Directory.Exists(NewFolder) Then System.IO.Directory.Delete(NewFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 
@@ -657,6 +661,10 @@ Partial Public Class CustomSubEntity
             Return True
 
         Catch ex As Exception
+            Try
+                If Not String.IsNullOrEmpty(NewFolder) AndAlso System.IO.Directory.Exists(NewFolder) Then System.IO.Directory.Delete(NewFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 

@@ -227,11 +227,11 @@ Partial Public Class CustomSubEntity
                                                                  ByVal fileTypeTOOL As Boolean, _
                                                                   ByVal fileTypePICKLISTS As Boolean) As Boolean
 
+        ' Each call gets its own folder under the system temp path, named from a random
+        ' file name without its extension. The trailing backslash is needed because every
+        ' path below is built by plain concatenation.
+        Dim strTempFolder As String = Path.GetTempPath & Computer.JustFileNameNoExt(Path.GetRandomFileName()) & "\"
         Try
-            ' Each call gets its own folder under the system temp path, named from a random
-            ' file name without its extension. The trailing backslash is needed because every
-            ' path below is built by plain concatenation.
-            Dim strTempFolder As String = Path.GetTempPath & Computer.JustFileNameNoExt(Path.GetRandomFileName()) & "\"
             System.IO.Directory.CreateDirectory(strTempFolder)
             ' The picklist folder exists only when picklists are requested. Later writes use
             ' "PickLists\"; Windows paths ignore case, so that is the same folder.
@@ -351,6 +351,10 @@ Partial Public Class CustomSubEntity
 
             Return bIsFolderSuccessfullyZipped
         Catch ex As Exception
+            Try
+                If System.IO.Directory.Exists(strTempFolder) Then System.IO.Directory.Delete(strTempFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 
@@ -412,8 +416,8 @@ Partial Public Class CustomSubEntity
                                          ByVal fileTypePICKLISTS As Boolean, _
                                          ByVal Overwrite As Boolean) As Boolean
 
+        Dim strTempFolder As String = Path.GetTempPath & Computer.JustFileNameNoExt(Path.GetRandomFileName()) & "\"
         Try
-            Dim strTempFolder As String = Path.GetTempPath & Computer.JustFileNameNoExt(Path.GetRandomFileName()) & "\"
             System.IO.Directory.CreateDirectory(strTempFolder)
 
             Dim dir As New DirectoryInfo(strTempFolder)
@@ -642,6 +646,10 @@ Partial Public Class CustomSubEntity
             ' exist and Overwrite is False are not reported.
             Return True
         Catch ex As Exception
+            Try
+                If System.IO.Directory.Exists(strTempFolder) Then System.IO.Directory.Delete(strTempFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 

@@ -350,11 +350,11 @@ Partial Class CustomSubEntity
                                                    ByVal fileTypeDTB As Boolean, ByVal fileTypeDLY As Boolean, ByVal fileTypeLAY As Boolean, ByVal fileTypeRULE As Boolean,
                                                    ByVal fileTypeMATH As Boolean, ByVal fileTypeDOC As Boolean, ByVal fileTypeTPL As Boolean, ByVal fileTypeTOOL As Boolean) As Boolean
 
+    'Make a temp dir
+    Dim strTempFolder As String =
+        System.IO.Path.GetTempPath() + JustFileNameNoExt(System.IO.Path.GetRandomFileName()) & "\"
     Try
 
-      'Make a temp dir
-      Dim strTempFolder As String =
-          System.IO.Path.GetTempPath() + JustFileNameNoExt(System.IO.Path.GetRandomFileName()) & "\"
       ' Each call gets its own folder under the system temp path, named from a random file name
       ' without its extension. Calls therefore do not collect each other's files.
       System.IO.Directory.CreateDirectory(strTempFolder)
@@ -452,6 +452,10 @@ Partial Class CustomSubEntity
       Return OK
 
     Catch ex As Exception
+      Try
+        If System.IO.Directory.Exists(strTempFolder) Then System.IO.Directory.Delete(strTempFolder, True)
+      Catch
+      End Try
       Throw ex
     End Try
 
@@ -495,10 +499,10 @@ Partial Class CustomSubEntity
                                                    ByVal Overwrite As Boolean) As Boolean
 
 
+    'Unzip to a directory
+    Dim strTempFolder As String = System.IO.Path.GetTempPath() + JustFileNameNoExt(System.IO.Path.GetRandomFileName()) & "\"
     Try
 
-      'Unzip to a directory
-      Dim strTempFolder As String = System.IO.Path.GetTempPath() + JustFileNameNoExt(System.IO.Path.GetRandomFileName()) & "\"
       System.IO.Directory.CreateDirectory(strTempFolder)
       Dim diStempFolder As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(strTempFolder)
 
@@ -621,6 +625,10 @@ Partial Class CustomSubEntity
 
       Return True
     Catch ex As Exception
+      Try
+        If System.IO.Directory.Exists(strTempFolder) Then System.IO.Directory.Delete(strTempFolder, True)
+      Catch
+      End Try
       Throw ex
     End Try
 

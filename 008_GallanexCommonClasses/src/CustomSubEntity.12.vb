@@ -378,11 +378,11 @@ Partial Public Class CustomSubEntity
                                                     ByVal fileTypeDTB As Boolean, ByVal fileTypeDLY As Boolean, ByVal fileTypeLAY As Boolean, _
                                                     ByVal fileTypeRULE As Boolean, ByVal fileTypeMATH As Boolean, _
                                                    ByVal fileTypeDOC As Boolean, ByVal fileTypeRTF As Boolean, ByVal fileTypeTPL As Boolean, ByVal fileTypeTOOL As Boolean, ByVal fileTypePICKLISTS As Boolean) As Boolean
+    ' Each call gets its own random folder under the temp path, with the extension dropped from
+    ' the random name. Everything placed in it is zipped and then deleted. The trailing "\" is
+    ' required because every path below is built by concatenation.
+    Dim sFolder As String = System.IO.Path.GetTempPath & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
     Try
-      ' Each call gets its own random folder under the temp path, with the extension dropped from
-      ' the random name. Everything placed in it is zipped and then deleted. The trailing "\" is
-      ' required because every path below is built by concatenation.
-      Dim sFolder As String = System.IO.Path.GetTempPath & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
       System.IO.Directory.CreateDirectory(sFolder)
       If fileTypePICKLISTS = True Then
         ' Created here as "picklists\" but written to as "PickLists\" below. Windows paths ignore
@@ -506,6 +506,10 @@ Partial Public Class CustomSubEntity
       Return lOK
 
     Catch ex As Exception
+      Try
+        If System.IO.Directory.Exists(sFolder) Then System.IO.Directory.Delete(sFolder, True)
+      Catch
+      End Try
       Throw ex
     End Try
   End Function

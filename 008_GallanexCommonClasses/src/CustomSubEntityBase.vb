@@ -20,10 +20,10 @@ Partial Public Class CustomSubEntity
   , ByVal fileTypeDTB As Boolean, ByVal fileTypeDLY As Boolean, ByVal fileTypeLAY As Boolean, ByVal fileTypeRULE As Boolean _
   , ByVal fileTypeMATH As Boolean, ByVal fileTypeDOC As Boolean, ByVal fileTypeRTF As Boolean, ByVal fileTypeTPL As Boolean _
   , ByVal fileTypeTOOL As Boolean, ByVal fileTypePICKLISTS As Boolean, ByVal Overwrite As Boolean) As Boolean
+    ' The extension of the random name is dropped, so each call gets its own folder under the
+    ' temp path. The folder ends in a backslash, which the later path concatenations rely on.
+    Dim tempFolderRoot As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
     Try
-      ' The extension of the random name is dropped, so each call gets its own folder under the
-      ' temp path. The folder ends in a backslash, which the later path concatenations rely on.
-      Dim tempFolderRoot As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
       System.IO.Directory.CreateDirectory(tempFolderRoot)
       Dim TempFolder As New System.IO.DirectoryInfo(tempFolderRoot)
       Dim tempFolderName As String = String.Empty
@@ -175,6 +175,10 @@ Partial Public Class CustomSubEntity
       End Try
       Return True
     Catch ex As Exception
+      Try
+        If System.IO.Directory.Exists(tempFolderRoot) Then System.IO.Directory.Delete(tempFolderRoot, True)
+      Catch
+      End Try
       Throw ex
     End Try
   End Function
