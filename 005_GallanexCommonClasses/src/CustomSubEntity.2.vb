@@ -254,12 +254,12 @@ Partial Public Class CustomSubEntity
                     sValue = cCurrentEntityDataRow(FieldName).ToString
 
                     Try
-                        intValue = CType(cCurrentEntityDataRow(FieldName), Integer)
+                        Dim decValue As Decimal = CType(cCurrentEntityDataRow(FieldName), Decimal)
 
-                        If intValue = 0 Then
+                        If decValue = 0 Then
                             sValue = ""
                         Else
-                            sValue = intValue.ToString("c")
+                            sValue = decValue.ToString("c")
                         End If
 
                     Catch ex As Exception
@@ -334,13 +334,14 @@ Partial Public Class CustomSubEntity
 
                     ' Convert Contect
 
-                    Dim rtfTempBox As New RichTextBox
+                    Using rtfTempBox As New RichTextBox
                     ' A RichTextBox that is never shown parses the RTF, and its Text property
                     ' gives the plain text. Invalid RTF makes the Rtf setter throw
                     ' ArgumentException, which ends up as ACTFieldNotFound.
                     rtfTempBox.Rtf = sValue
 
                     sValue = rtfTempBox.Text
+                    End Using
 
                 ElseIf sValue.StartsWith("<!DOCTYPE html") Then
 
@@ -482,10 +483,11 @@ Partial Public Class CustomSubEntity
                 End If
 
 
-                Dim EntityDefineFrm As New frmEntityDefine(HostApplication, HostFrameWork, cDescriptor, cAvailViews, sTemplateName, sTemplateNameandPath, lAutoGenerate, Preferences_Toolkit, True)
+                Using EntityDefineFrm As New frmEntityDefine(HostApplication, HostFrameWork, cDescriptor, cAvailViews, sTemplateName, sTemplateNameandPath, lAutoGenerate, Preferences_Toolkit, True)
 
 
-                EntityDefineFrm.ShowDialog()
+                    EntityDefineFrm.ShowDialog()
+                End Using
 
             Else
                 ' Subscriber databases get an information message; other users without rights
@@ -513,7 +515,12 @@ Partial Public Class CustomSubEntity
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
             ' The schema lock is taken before the descriptor is changed.
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Schema)
-            HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
 
             ' Errors from unlocking or refreshing the schema are swallowed, so a successful
@@ -545,7 +552,12 @@ Partial Public Class CustomSubEntity
 
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Schema)
-            HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
             Try
                 ' Make shure database is unlocked

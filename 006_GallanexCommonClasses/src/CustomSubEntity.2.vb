@@ -162,26 +162,23 @@ Partial Public Class CustomSubEntity
                 Case "System.Int64" 'Long
                     RtnString = cCurrentEntityDataRow(FieldName).ToString
 
-                Case "System.Decimal" 'Currency, money and decimal fields map to system.decimal, Convert to Integers for Gallanex Output 
+                Case "System.Decimal" 'Currency, money and decimal fields map to system.decimal
                     RtnString = cCurrentEntityDataRow(FieldName).ToString
 
                     Try
-                        ' The Decimal is converted to Integer by VB rounding to the nearest
-                        ' even whole number, so 12.5 becomes 12 and 13.5 becomes 14, and cents
-                        ' are dropped before formatting. If the conversion throws, for example
-                        ' on DBNull or a value above Int32.MaxValue, the exception is
-                        ' swallowed and the raw text from the line above is kept.
-                        ResultsInt = cCurrentEntityDataRow(FieldName)
-                        ' Any value that rounds to zero, such as 0.4, gives an empty string
-                        ' here, so the caller's empty value is returned instead of a zero
-                        ' amount.
-                        If ResultsInt = 0 Then
+                        ' The Decimal keeps its cents. If the conversion throws, for example
+                        ' on DBNull, the exception is swallowed and the raw text from the line
+                        ' above is kept.
+                        Dim ResultsDec As Decimal = CType(cCurrentEntityDataRow(FieldName), Decimal)
+                        ' A zero amount gives an empty string here, so the caller's empty
+                        ' value is returned instead.
+                        If ResultsDec = 0 Then
                             RtnString = ""
                         Else
                             ' "c" uses the current culture's currency format, so 1234 shows as
                             ' 1,234.00 with the local symbol, and the output differs by
                             ' machine locale.
-                            RtnString = ResultsInt.ToString("c")
+                            RtnString = ResultsDec.ToString("c")
                         End If
 
                     Catch ex As Exception
@@ -244,8 +241,10 @@ Partial Public Class CustomSubEntity
             End If
 
             ' Every value passes through RTF conversion, including numbers, dates and the
-            ' caller's empty value. A new RichTextBox is created on each call.
-            RtnString = RTF.ConvertMEMOtoASC(RtnString, New System.Windows.Forms.RichTextBox())
+            ' caller's empty value. A new RichTextBox is created and disposed on each call.
+            Using rtfTempBox As New System.Windows.Forms.RichTextBox()
+                RtnString = RTF.ConvertMEMOtoASC(RtnString, rtfTempBox)
+            End Using
             'AFTER CHANGING TO ASCII TEST FOR NO ENTRY OR EMPTY STRING
             If RtnString = String.Empty Then
                 RtnString = sEmptyReturnStringValue
@@ -409,8 +408,9 @@ Partial Public Class CustomSubEntity
                 If sTemplateName <> Nothing And sTemplateNameandPath <> Nothing Then
                     isTemplate = True
                 End If
-                Dim EntityDefWizard As New frmEntityDefine(HostApplication, HostFrameWork, cEntity, AvailView, sTemplateName, sTemplateNameandPath, isTemplate, Preferences_Toolkit, True)
-                EntityDefWizard.ShowDialog()
+                Using EntityDefWizard As New frmEntityDefine(HostApplication, HostFrameWork, cEntity, AvailView, sTemplateName, sTemplateNameandPath, isTemplate, Preferences_Toolkit, True)
+                    EntityDefWizard.ShowDialog()
+                End Using
             Else
                 ' Users who are refused get an information message on a subscriber (remote)
                 ' database and a warning message otherwise.
@@ -439,7 +439,12 @@ Partial Public Class CustomSubEntity
             ' before the description is written.
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Schema)
-            HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
             ' Failures while unlocking or refreshing the schema are swallowed, so the
             ' descriptor is still returned after the update itself succeeded.
             Try
@@ -473,7 +478,12 @@ Partial Public Class CustomSubEntity
             ' UpdateDescription.
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Schema)
-            HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
             ' Unlock and refresh errors are ignored, as in UpdateDescription.
             Try

@@ -101,15 +101,14 @@ Partial Public Class CustomSubEntity
                 Case "System.Decimal"
                     sReturnValue = cCurrentEntityDataRow(FieldName).ToString
                     Try
-                        ' The value goes through an Integer, so 2.6 shows as the currency form of
-                        ' 3, and anything that rounds to 0 gives empty text.
-                        iTempValue = cCurrentEntityDataRow(FieldName)
-                        If iTempValue = 0 Then
+                        ' The value keeps its cents; only a zero amount gives empty text.
+                        Dim decTempValue As Decimal = CType(cCurrentEntityDataRow(FieldName), Decimal)
+                        If decTempValue = 0 Then
                             sReturnValue = ""
                         Else
                             ' The "c" format uses the current culture's currency symbol and
                             ' decimals.
-                            sReturnValue = iTempValue.ToString("c")
+                            sReturnValue = decTempValue.ToString("c")
                         End If
                     Catch ex As Exception
                         'Case after a System.String field was changed to a Date field and not all records could be changed "0"
@@ -164,9 +163,10 @@ Partial Public Class CustomSubEntity
                 ' The check is case-sensitive and looks only at the first five characters.
                 If sReturnValue.Substring(0, 5) = "{\rtf" Then
                     ' The RichTextBox is only used to turn RTF markup into its plain text.
-                    Dim t As New System.Windows.Forms.RichTextBox
+                    Using t As New System.Windows.Forms.RichTextBox
                     t.Rtf = sReturnValue
                     sReturnValue = t.Text
+                    End Using
                 Else
                     sReturnValue = sReturnValue
                 End If
@@ -291,8 +291,9 @@ Partial Public Class CustomSubEntity
                     lTemplate = True
                 End If
 
-                Dim ui As New frmEntityDefine(HostApplication, HostFrameWork, CustomEntityDescriptor, pDsEntities, sTemplateName, sTemplateNameandPath, lTemplate, Preferences_Toolkit, True)
+                Using ui As New frmEntityDefine(HostApplication, HostFrameWork, CustomEntityDescriptor, pDsEntities, sTemplateName, sTemplateNameandPath, lTemplate, Preferences_Toolkit, True)
                 ui.ShowDialog()
+                End Using
 
 
             Else
@@ -326,7 +327,12 @@ Partial Public Class CustomSubEntity
             ' is released before the schema is refreshed.
             DescriptorBaseManager.SuspendNotification()
             HostFramework.Database.LockDatabase(DatabaseLockReason.Other)
-            HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
             ' Errors while unlocking or refreshing are ignored, so the update counts as done once
             ' it is written.
@@ -355,7 +361,12 @@ Partial Public Class CustomSubEntity
             ' Same order as UpdateDescription: suspend, lock, update, then unlock and refresh.
             DescriptorBaseManager.SuspendNotification()
             HostFramework.Database.LockDatabase(DatabaseLockReason.Other)
-            HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
             Try
                 HostFramework.Database.UnlockDatabase()
                 HostFramework.Fields.RefreshSchema()

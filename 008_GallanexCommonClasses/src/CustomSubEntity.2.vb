@@ -166,8 +166,8 @@ Partial Public Class CustomSubEntity
             ElseIf sDataType = "System.Decimal" Then
                 r_sVal = cCurrentEntityDataRow(FieldName).ToString
                 Try
-                    iVal = CType(cCurrentEntityDataRow(FieldName), Integer)
-                    If iVal = 0 Then r_sVal = "" Else r_sVal = iVal.ToString("c")
+                    Dim decVal As Decimal = CType(cCurrentEntityDataRow(FieldName), Decimal)
+                    If decVal = 0 Then r_sVal = "" Else r_sVal = decVal.ToString("c")
                 Catch
                 End Try
 
@@ -210,9 +210,10 @@ Partial Public Class CustomSubEntity
                     ' if this is a RTF formatted string we need a rich text box to get the plain text from it.  
 
                     'the font is automactially formatted here
-                    Dim rtb As New System.Windows.Forms.RichTextBox
+                    Using rtb As New System.Windows.Forms.RichTextBox
                     rtb.Rtf = r_sVal
                     r_sVal = rtb.Text
+                    End Using
                 Else
                     r_sVal = r_sVal
                 End If
@@ -328,8 +329,9 @@ Partial Public Class CustomSubEntity
                 ' both the name and the location are non-empty.
                 If sTemplateName <> Nothing And sTemplateNameandPath <> Nothing Then lIsTemplate = True
 
-                Dim ee As New frmEntityDefine(HostApplication, HostFrameWork, cCurrentEntityDescriptor, cmoddatset, sTemplateName, sTemplateNameandPath, lIsTemplate, Preferences_Toolkit, True)
+                Using ee As New frmEntityDefine(HostApplication, HostFrameWork, cCurrentEntityDescriptor, cmoddatset, sTemplateName, sTemplateNameandPath, lIsTemplate, Preferences_Toolkit, True)
                 ee.ShowDialog()
+                End Using
 
             Else
                 If HostFrameWork.ActDatabase.IsSubscriber Then
@@ -355,7 +357,12 @@ Partial Public Class CustomSubEntity
             ' The schema-change lock is held only while the description is written, and it is
             ' released before the schema refresh.
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
-            HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDescription(Descriptor, sDescription)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
             ' Failures while unlocking or refreshing are swallowed, so the update still counts as
             ' successful.
@@ -387,7 +394,12 @@ Partial Public Class CustomSubEntity
             ' The lock is held only while the display name is written, and it is released before
             ' the schema refresh.
             HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
-            HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Try
+                HostFramework.CustomEntities.UpdateCustomEntityDisplayName(Descriptor, sDisplayname)
+            Catch
+                HostFramework.Database.UnlockDatabase()
+                Throw
+            End Try
 
             Try
                 HostFramework.Database.UnlockDatabase()
