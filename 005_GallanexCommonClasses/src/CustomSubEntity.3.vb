@@ -83,9 +83,11 @@ Partial Public Class CustomSubEntity
                                                ByVal sDescription As String, ByVal dt As DataTable) As CustomEntityDescriptor
            Dim ProgressBar As New frmProgressBarwithTitle
            Dim TotalRows As Integer
+           Dim bNotificationSuspended As Boolean = False
            Try
                If ACTData.CanUserModifyDatabase(HostFramework) Then
                    HostFramework.Fields.SuspendNotification()
+                   bNotificationSuspended = True
 
                    ProgressBar.Text = "Impact Suite"
                    ProgressBar.lblTitle.Text = "Creating table: " & sDisplayName
@@ -346,6 +348,12 @@ Partial Public Class CustomSubEntity
                ' Unlock and refresh have their own handler, so a failure here cannot replace the
                ' function's result or an exception already in flight. The progress window is
                ' still closed after them.
+               Try
+                   If bNotificationSuspended Then
+                       HostFramework.Fields.ResumeNotification()
+                   End If
+               Catch
+               End Try
                Try
                    HostFramework.Database.UnlockDatabase()
                    ' Refreshing the schema after unlocking lets the rest of the framework see the

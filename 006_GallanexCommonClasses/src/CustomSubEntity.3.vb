@@ -247,11 +247,13 @@ Partial Public Class CustomSubEntity
                                                 ByVal sDescription As String, ByVal dt As DataTable) As Act.Framework.CustomEntities.CustomEntityDescriptor
 
       Dim cProgressBar As New Gallanex.Common.Utilities.frmProgressBarwithTitle
+      Dim bNotificationSuspended As Boolean = False
       Try
 
          If ACTData.CanUserModifyDatabase(HostFramework) = True Then
 
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+            bNotificationSuspended = True
 
             cProgressBar.Text = "Impact Suite"
             cProgressBar.lblTitle.Text = "Creating: " & sDisplayName
@@ -509,6 +511,8 @@ Partial Public Class CustomSubEntity
       Catch ex As Exception
          Throw ex
       Finally
+         ' Notification is resumed before the refresh below, so the refresh reports the new fields.
+         If bNotificationSuspended Then Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
          Try
 
             ' The Finally block runs on every path, including the no-permission path where no lock

@@ -27,11 +27,13 @@ Partial Public Class CustomSubEntity
           ByVal dt As DataTable) As Act.Framework.CustomEntities.CustomEntityDescriptor
 
         Dim c As New Utilities.frmProgressBarwithTitle
+        Dim bNotificationSuspended As Boolean = False
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) = True Then
 
                 ' Suspend the event handlers in the descriptor collection to improve performance
                 DescriptorBaseManager.SuspendNotification()
+                bNotificationSuspended = True
 
                 c.Text = "Impact Suite"
                 c.lblTitle.Text = "Creating table: " & sDisplayName
@@ -320,6 +322,7 @@ Partial Public Class CustomSubEntity
         Finally
             ' Runs on every path, including the refused branch where no lock was taken. Errors
             ' here are ignored so that the progress form is still closed.
+            If bNotificationSuspended Then DescriptorBaseManager.ResumeNotification()
             Try
                 ' Now unlock the database for use
                 HostFramework.Database.UnlockDatabase()

@@ -91,6 +91,7 @@ Partial Public Class CustomSubEntity
 
         Dim ced As CustomEntityDescriptor
         Dim NumberOfSteps As Integer
+        Dim bNotificationSuspended As Boolean = False
 
 
 
@@ -99,6 +100,7 @@ Partial Public Class CustomSubEntity
             ' explains why, and Nothing is returned. The Finally block runs on both paths.
             If ACTData.CanUserModifyDatabase(HostFramework) = True Then
                 Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+                bNotificationSuspended = True
 
                 'Progress Bar Kick off
                 frmclsProg.Text = "Impact Suite"
@@ -407,6 +409,7 @@ Partial Public Class CustomSubEntity
         Finally
             ' Errors from unlocking and refreshing are swallowed, so the progress form still
             ' closes and an earlier exception is not replaced.
+            If bNotificationSuspended Then Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             Try
                 HostFramework.Database.UnlockDatabase()
                 ' The schema is refreshed after unlocking so the fields added above are
