@@ -38,6 +38,7 @@ Partial Public Class CustomSubEntity
 	Public Shared Function NewSubEntity(HostFramework As ActFramework, sEntityName As String, sDisplayName As String, parentEntities As ParentEntity, isDefineField As Boolean, sDescription As String, dt As DataTable) As CustomEntityDescriptor
 		' The window is created before Try so that Finally can always close it.
 		Dim oProgressBar As New frmProgressBarwithTitle
+		Dim bNotificationSuspended As Boolean = False
 		oProgressBar.TopMost = True
 		Try
 			If (ACTData.CanUserModifyDatabase(HostFramework) = True) Then
@@ -50,6 +51,7 @@ Partial Public Class CustomSubEntity
 				'***************************************************
 				'***************************************************
 				HostFramework.Fields.SuspendNotification()
+				bNotificationSuspended = True
 				'***************************************************
 				'***************************************************
 
@@ -412,6 +414,13 @@ Partial Public Class CustomSubEntity
 			Throw
 		Finally
 			Try
+				If bNotificationSuspended Then
+					HostFramework.Fields.ResumeNotification()
+				End If
+			Catch ex As Exception
+
+			End Try
+			Try
 				HostFramework.Database.UnlockDatabase()
 				HostFramework.Fields.RefreshSchema()
 			Catch ex As Exception
@@ -606,7 +615,7 @@ Partial Public Class CustomSubEntity
 
 				' Extended-activity entities are added by this separate check, whatever the
 				' value of lSystemTables.
-				If oItem.Name.ToUpper.Contains(ACTData.GALLANEX_EXTENDED_ACTIVITY) And IncludeExtenedActivity Then
+				If oItem.Name.ToUpper.Contains(ACTData.GALLANEX_EXTENDED_ACTIVITY) And IncludeExtenedActivity And Not oReturnList.Contains(oItem) Then
 					oReturnList.Add(oItem)
 				End If
 			Next

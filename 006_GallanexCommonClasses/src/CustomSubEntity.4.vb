@@ -28,6 +28,7 @@ Partial Public Class CustomSubEntity
                                           sDescription As String, ByVal dt As DataTable) As CustomEntityDescriptor
 
         Dim progress As Gallanex.Common.Utilities.frmProgressBarwithTitle = New Gallanex.Common.Utilities.frmProgressBarwithTitle
+        Dim bNotificationSuspended As Boolean = False
         progress.TopMost = True
         Try
 
@@ -39,6 +40,7 @@ Partial Public Class CustomSubEntity
                 End If
 
                 DescriptorBaseManager.SuspendNotification()
+                bNotificationSuspended = True
 
                 progress.Text = "Impact Suite"
                 progress.lblTitle.Text = "Creating: " & sDisplayName
@@ -379,6 +381,7 @@ Partial Public Class CustomSubEntity
             ' Errors from unlocking or refreshing are swallowed so that progress.Close still runs
             ' and an exception already propagating is not replaced. This block also runs on the
             ' early return for an existing entity.
+            If bNotificationSuspended Then DescriptorBaseManager.ResumeNotification()
             Try
                 HostFramework.Database.UnlockDatabase()
                 HostFramework.Fields.RefreshSchema()
@@ -532,7 +535,7 @@ Partial Public Class CustomSubEntity
     ''' <summary>
     ''' Entities whose names contain the relation or extended markers are left out unless
     ''' lSystemTables is set. Extended-activity entities are added when IncludeExtenedActivity is
-    ''' set, and the two checks are independent, so an entity passing both is added twice.
+    ''' set, unless the first check has already added them.
     ''' </summary>
     Public Shared Function GetCustomSubEntities(HostFramework As Act.Framework.ActFramework, ByVal lSystemTables As Boolean, ByVal IncludeExtenedActivity As Boolean) As System.Collections.Generic.List(Of Object)
         Try
@@ -549,7 +552,7 @@ Partial Public Class CustomSubEntity
                 If Not islookup Or lSystemTables Then
                     colCustomSubEntities.Add(CED)
                 End If
-                If CED.Name.ToUpper.Contains(ACTData.GALLANEX_EXTENDED_ACTIVITY) And IncludeExtenedActivity Then
+                If CED.Name.ToUpper.Contains(ACTData.GALLANEX_EXTENDED_ACTIVITY) And IncludeExtenedActivity And Not colCustomSubEntities.Contains(CED) Then
                     colCustomSubEntities.Add(CED)
                 End If
             Next

@@ -23,6 +23,7 @@ Partial Public Class CustomSubEntity
         Dim formSubEntityProgress As New Gallanex.Common.Utilities.frmProgressBarwithTitle
         Dim oCustomEntityDescriptor As CustomEntityDescriptor
         formSubEntityProgress.TopMost = True
+        Dim bNotificationSuspended As Boolean = False
 
         Try
 
@@ -39,6 +40,7 @@ Partial Public Class CustomSubEntity
                 ' Field notifications are suspended before any schema change. RefreshSchema in
                 ' Finally reloads the fields afterwards.
                 HostFramework.Fields.SuspendNotification()
+                bNotificationSuspended = True
 
                 formSubEntityProgress.Text = "Impact Suite"
                 formSubEntityProgress.lblTitle.Text = "Creating table: " & sDisplayName
@@ -364,6 +366,7 @@ Partial Public Class CustomSubEntity
             ' Finally runs on every exit, including the duplicate-name return and the permission
             ' branch where no lock was taken. Unlock and refresh errors are swallowed so they
             ' cannot replace the exception being rethrown or the value being returned.
+            If bNotificationSuspended Then HostFramework.Fields.ResumeNotification()
             Try
                 HostFramework.Database.UnlockDatabase()
                 HostFramework.Fields.RefreshSchema()

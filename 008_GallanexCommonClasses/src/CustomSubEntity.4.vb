@@ -23,6 +23,7 @@ Partial Public Class CustomSubEntity
                                   ByVal sDescription As String, _
                                   ByVal dt As DataTable) As Act.Framework.CustomEntities.CustomEntityDescriptor
         Dim frm As New frmProgressBarwithTitle
+        Dim bNotificationSuspended As Boolean = False
         frm.TopMost = True
         Try
 
@@ -31,6 +32,7 @@ Partial Public Class CustomSubEntity
                 If GetCustomEntityDescriptor(HostFramework, sEntityName) IsNot Nothing Then Return GetCustomEntityDescriptor(HostFramework, sEntityName)
 
                 Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+                bNotificationSuspended = True
                 frm.Text = "Impact Suite"
                 frm.lblTitle.Text = "Creating table: " & sDisplayName
                 Dim iCount As Integer
@@ -412,6 +414,7 @@ Partial Public Class CustomSubEntity
         Finally
             ' Unlock and refresh have their own Try so a failure in either cannot replace an
             ' exception being rethrown, and the progress form is still closed.
+            If bNotificationSuspended Then Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             Try
                 HostFramework.Database.UnlockDatabase()
                 HostFramework.Fields.RefreshSchema()
@@ -599,7 +602,7 @@ Partial Public Class CustomSubEntity
 
                 ' Extended-activity entities are added by this separate check when
                 ' IncludeExtenedActivity is True.
-                If oEDv5.Name.ToUpper.Contains(Classes.ACTData.GALLANEX_EXTENDED_ACTIVITY) = True And IncludeExtenedActivity = True Then oList.Add(oEDv5)
+                If oEDv5.Name.ToUpper.Contains(Classes.ACTData.GALLANEX_EXTENDED_ACTIVITY) = True And IncludeExtenedActivity = True And Not oList.Contains(oEDv5) Then oList.Add(oEDv5)
 
             Next
 
