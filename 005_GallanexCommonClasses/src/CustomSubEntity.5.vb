@@ -50,9 +50,8 @@ Partial Public Class CustomSubEntity
                 Next
             Else
                 For Each FieldDescriptor As Act.Framework.Database.FieldDescriptor In HostFramework.Fields.GetFields(EntityDescriptor)
-                    ' This branch compares column names with exact case, while the null-descriptor
-                    ' branch upper-cases both sides.
-                    If FieldDescriptor.ColumnName = CustomFieldDescriptor.ColumnName Then
+                    ' This branch upper-cases both sides, as the null-descriptor branch does.
+                    If FieldDescriptor.ColumnName.ToString.ToUpper = CustomFieldDescriptor.ColumnName.ToString.ToUpper Then
                         Return FieldDescriptor
                     End If
                 Next
@@ -80,14 +79,14 @@ Partial Public Class CustomSubEntity
             ' Grid columns may carry the entity name as a prefix. With entity "Orders", DataMember
             ' "Orders Amount" is looked up as "Amount".
             If Column.DataMember.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                sOrigName = sOrigName.Substring(sOrigName.IndexOf(" ") + 1)
+                sOrigName = sOrigName.Substring((EntityManager.ManagedEntity.Name & " ").Length)
             End If
             CustomfdOrig = CustomSubEntity.GetFieldDescriptorByANYString(sOrigName, EntityManager)
             If CustomfdOrig Is Nothing Then
                 ' Falls back to the column key only when the data member did not resolve.
                 Dim sOrigKey As String = Column.Key
                 If Column.Key.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                    sOrigKey = sOrigKey.Substring(sOrigKey.IndexOf(" ") + 1)
+                    sOrigKey = sOrigKey.Substring((EntityManager.ManagedEntity.Name & " ").Length)
                 End If
                 CustomfdOrig = GetFieldDescriptorByANYString(sOrigKey, EntityManager)
             End If
@@ -304,6 +303,9 @@ Partial Public Class CustomSubEntity
                     Return FieldDest
                 End If
                 Dim sTest As String = "sDummyString"
+            Next
+
+            For Each FieldDest As Act.Framework.CustomEntities.CustomEntityFieldDescriptor In manager.GetCustomEntityFieldDescriptors
                 ' Both names must contain an underscore; otherwise the trimmed comparison is
                 ' skipped. For example, "AMOUNT_1" and "AMOUNT_2" both trim to "AMOUNT" and count
                 ' as a match.
@@ -436,13 +438,16 @@ Partial Public Class CustomSubEntity
                 End If
                 ' The write lock is taken before the delete and released afterwards.
                 HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Write)
-                HostFramework.CustomEntities.DeleteCustomEntity(oDescriptor)
-                ' Failures while unlocking or refreshing the schema are ignored, so the method
-                ' still reports True once the delete call returned.
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch ex As Exception
+                    HostFramework.CustomEntities.DeleteCustomEntity(oDescriptor)
+                Finally
+                    ' Failures while unlocking or refreshing the schema are ignored, so the method
+                    ' still reports True once the delete call returned.
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch ex As Exception
+                    End Try
                 End Try
                 Return True
             Else
@@ -476,11 +481,15 @@ Partial Public Class CustomSubEntity
                 Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
                 ' Fields.Delete takes a framework field descriptor, so the custom descriptor is
                 ' translated first.
-                HostFramework.Fields.Delete(CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch ex As Exception
+                    HostFramework.Fields.Delete(CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
+                Finally
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch ex As Exception
+                    End Try
                 End Try
                 Return True
             Else

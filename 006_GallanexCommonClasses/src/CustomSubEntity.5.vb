@@ -47,8 +47,7 @@ Partial Public Class CustomSubEntity
     End Function
 
     ''' <summary>
-    ''' Inside the descriptor branch, and in the extra pass below, column names are compared with
-    ''' case taken into account. The other overload ignores case.
+    ''' Column names are compared ignoring case in every branch, as in the other overload.
     ''' </summary>
     Public Shared Function GetFieldDescriptorFromCustomFieldDescriptor(ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor, ByVal CustomFieldDescriptor As CustomEntities.CustomEntityFieldDescriptor) As Act.Framework.Database.FieldDescriptor
         Try
@@ -68,7 +67,7 @@ Partial Public Class CustomSubEntity
                 '-- the Custom Descriptors to find the Custom Field Descriptor with 
                 '-- the same name (column name), if there is one.
                 For Each cFields As Act.Framework.Database.FieldDescriptor In HostFramework.Fields.GetFields(EntityDescriptor)
-                    If cFields.ColumnName = CustomFieldDescriptor.ColumnName Then
+                    If cFields.ColumnName.ToString.ToUpper = CustomFieldDescriptor.ColumnName.ToString.ToUpper Then
                         Return cFields
                     End If
                 Next
@@ -76,7 +75,7 @@ Partial Public Class CustomSubEntity
             '-- If we are here, we haven't found the Custom Entity related to the 
             '-- Custom Field Descriptor
             For Each cFields As Act.Framework.Database.FieldDescriptor In HostFramework.Fields.GetFields(EntityDescriptor, CType(1, Act.Framework.Database.FieldDescriptorAccess))
-                If cFields.ColumnName = CustomFieldDescriptor.ColumnName Then
+                If cFields.ColumnName.ToString.ToUpper = CustomFieldDescriptor.ColumnName.ToString.ToUpper Then
                     Return cFields
                 End If
             Next
@@ -117,13 +116,13 @@ Partial Public Class CustomSubEntity
             '-- <FieldAliasName>.<Entity PluralName>.<FieldAliasName>
             Dim Name As String = Column.DataMember
             If Column.DataMember.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                Name = Name.Substring(Name.IndexOf(" ") + 1)
+                Name = Name.Substring((EntityManager.ManagedEntity.Name & " ").Length)
             End If
             FieldDescriptor = GetFieldDescriptorByANYString(Name, EntityManager)
             If FieldDescriptor Is Nothing Then
                 Name = Column.Key
                 If Column.Key.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                    Name = Name.Substring(Name.IndexOf(" ") + 1)
+                    Name = Name.Substring((EntityManager.ManagedEntity.Name & " ").Length)
                 End If
                 FieldDescriptor = GetFieldDescriptorByANYString(Name, EntityManager)
             End If
@@ -449,11 +448,10 @@ Partial Public Class CustomSubEntity
 
     End Function
     ''' <summary>
-    ''' Matching runs in three passes over the same descriptors. The first pass accepts a field on
-    ''' an exact column and table match, or on the column prefix before the last underscore with the
-    ''' table given either as is or with "CUST_" in front. The second pass toggles the "TBL_" prefix
-    ''' on the table and retries the exact match. Within the first pass the first field in array
-    ''' order that meets any test wins, so an earlier prefix match beats a later exact match.
+    ''' Matching runs in passes over the same descriptors. The first pass accepts a field on an
+    ''' exact column and table match; the next one on the column prefix before the last underscore
+    ''' with the table given either as is or with "CUST_" in front. The last pass toggles the "TBL_"
+    ''' prefix on the table and retries the exact match. An exact match thus beats a prefix match.
     ''' </summary>
     Public Shared Function GetFieldDescriptorByColumnName(sTableName As String, sColumnName As String, ByVal manager As CustomSubEntityManager(Of CustomSubEntityGallanex)) As CustomEntityFieldDescriptor
         Try
@@ -468,6 +466,9 @@ Partial Public Class CustomSubEntity
                 Else
                     Dim sDummyStrings As String = "sDummyString"
                 End If
+            Next
+
+            For Each fd In fieldDescs
                 ' Both names must contain an underscore before the Substring calls run, because
                 ' LastIndexOf returns -1 otherwise and Substring(0, -1) would throw. For example,
                 ' "PRICE_1" and "PRICE_2" both reduce to "PRICE" and match when the tables agree.
@@ -625,13 +626,16 @@ Partial Public Class CustomSubEntity
                 ' The database is locked for maintenance before the entity definition is removed.
                 ' The unlock and schema refresh follow only after the delete call returns.
                 HostFramework.Database.LockDatabase(DatabaseLockReason.DatabaseMaintenance)
-                HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
-                ' Failures while unlocking or refreshing the schema are ignored, so the method
-                ' still reports True once the delete itself has succeeded.
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch ex As System.Exception
+                    HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
+                Finally
+                    ' Failures while unlocking or refreshing the schema are ignored, so the method
+                    ' still reports True once the delete itself has succeeded.
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch ex As System.Exception
+                    End Try
                 End Try
                 Return True
             Else

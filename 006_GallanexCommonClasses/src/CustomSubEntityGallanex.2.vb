@@ -22,18 +22,22 @@ Partial Public Class CustomSubEntity
             If ACTData.CanUserModifyDatabase(HostFramework) Then
                 HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaModification)
                 ' Change notifications are suspended while the field is deleted. The lock taken
-                ' above must be released by UnlockDatabase below on the normal path.
+                ' above is released by UnlockDatabase below on every path.
                 Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
                 ' Fields.Delete needs the general FieldDescriptor, so it is resolved from the
                 ' custom-entity field descriptor first.
-                HostFramework.Fields.Delete(CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
-                ' Unlock and schema refresh run only after the delete call returns. Any error from
-                ' them is swallowed, so the method still reports True once the delete itself has
-                ' not thrown.
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch ex As Exception
+                    HostFramework.Fields.Delete(CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
+                Finally
+                    ' Notification is resumed, then unlock and schema refresh run, whether or not
+                    ' the delete threw. Errors from them are swallowed, so the method still
+                    ' reports True once the delete itself has not thrown.
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch ex As Exception
+                    End Try
                 End Try
                 Return True
 

@@ -50,13 +50,13 @@ Partial Public Class CustomSubEntity
             End If
             Dim sColumnName As String = Column.DataMember
             If Column.DataMember.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                sColumnName = sColumnName.Substring(sColumnName.IndexOf(" ") + 1)
+                sColumnName = sColumnName.Substring((EntityManager.ManagedEntity.Name & " ").Length)
             End If
             cFieldDescriptor = GetFieldDescriptorByANYString(sColumnName, EntityManager)
             If cFieldDescriptor Is Nothing Then
                 Dim sKeyName As String = Column.Key
                 If Column.Key.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                    sKeyName = sKeyName.Substring(sKeyName.IndexOf(" ") + 1)
+                    sKeyName = sKeyName.Substring((EntityManager.ManagedEntity.Name & " ").Length)
                 End If
                 cFieldDescriptor = GetFieldDescriptorByANYString(sKeyName, EntityManager)
             End If
@@ -79,7 +79,7 @@ Partial Public Class CustomSubEntity
             ' Strips only the first "<EntityName> " prefix, compared without regard to case. For
             ' example, with entity "Orders", "ORDERS Unit Price" becomes "Unit Price".
             If sFieldName.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                sFieldName = sFieldName.Substring(sFieldName.IndexOf(" ") + 1)
+                sFieldName = sFieldName.Substring((EntityManager.ManagedEntity.Name & " ").Length)
             End If
             If cFieldDescriptor Is Nothing Then cFieldDescriptor = GetFieldDescriptorByAlias(sFieldName, EntityManager) Else Return cFieldDescriptor
             If cFieldDescriptor Is Nothing Then cFieldDescriptor = GetFieldDescriptorByDisplayName(sFieldName, EntityManager) Else Return cFieldDescriptor
@@ -214,7 +214,7 @@ Partial Public Class CustomSubEntity
         End Try
     End Function
     ''' <summary>
-    ''' Matches on table and column in two passes. The first pass tries an exact match, then
+    ''' Matches on table and column in passes. The first pass tries an exact match, the next
     ''' compares only the text before the last underscore in both column names, against either the
     ''' given table or "CUST_" plus it. For example "AMOUNT_12" and "Amount_7" both reduce to
     ''' "AMOUNT".
@@ -226,6 +226,8 @@ Partial Public Class CustomSubEntity
                     Return cFieldDescriptor
                 End If
                 Dim Dummy As String = "sDummyString"
+            Next
+            For Each cFieldDescriptor As CustomEntityFieldDescriptor In manager.GetCustomEntityFieldDescriptors()
                 ' The underscore check has to come first, because Substring with a length of -1
                 ' would throw when either name has no underscore.
                 If Not cFieldDescriptor.ColumnName.LastIndexOf("_") = -1 And Not sColumnName.LastIndexOf("_") = -1 Then
@@ -347,13 +349,16 @@ Partial Public Class CustomSubEntity
                 Dim EntityDescriptor As CustomEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sEntityName)
                 If EntityDescriptor Is Nothing Then Return True
                 HostFramework.Database.LockDatabase(DatabaseLockReason.CustomEntityStructure)
-                HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
-                ' Unlock and schema refresh errors are swallowed, so a completed delete still
-                ' reports True.
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch : End Try
+                    HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
+                Finally
+                    ' Unlock and schema refresh errors are swallowed, so a completed delete still
+                    ' reports True.
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch : End Try
+                End Try
                 Return True
             Else
                 ' Without modify rights, a subscriber (remote) database gets an informational
@@ -384,11 +389,15 @@ Partial Public Class CustomSubEntity
                 DescriptorBaseManager.SuspendNotification()
                 ' The framework field is found by matching the column name of the custom field
                 ' descriptor.
-                HostFramework.Fields.Delete(GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch : End Try
+                    HostFramework.Fields.Delete(GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
+                Finally
+                    DescriptorBaseManager.ResumeNotification()
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch : End Try
+                End Try
                 Return True
             Else
                 If HostFramework.ActDatabase.IsSubscriber Then

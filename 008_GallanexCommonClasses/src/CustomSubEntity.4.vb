@@ -669,9 +669,8 @@ Partial Public Class CustomSubEntity
 
 
                 For Each fd As Act.Framework.Database.FieldDescriptor In HostFramework.Fields.GetFields(EntityDescriptor)
-                    ' Unlike the Main branch and the other overload, entity columns here must
-                    ' match case exactly.
-                    If fd.ColumnName = CustomFieldDescriptor.ColumnName Then Return fd
+                    ' As in the Main branch and the other overload, case is ignored.
+                    If fd.ColumnName.ToString.ToUpper = CustomFieldDescriptor.ColumnName.ToString.ToUpper Then Return fd
                 Next
 
             End If

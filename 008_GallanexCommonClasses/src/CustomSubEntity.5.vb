@@ -31,10 +31,10 @@ Partial Public Class CustomSubEntity
             If EntityManager Is Nothing Then Return tmpEntityFieldDescriptor
 
             Dim strColName As String = Column.DataMember
-            ' Only the part after the first space is kept, and only when DataMember starts with
-            ' the entity name and a space. For example "Orders Amount" becomes "Amount".
+            ' Only the part after the entity name and a space is kept, and only when DataMember
+            ' starts with them. For example "Orders Amount" becomes "Amount".
             If Column.DataMember.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                strColName = strColName.Substring(strColName.IndexOf(" ") + 1)
+                strColName = strColName.Substring((EntityManager.ManagedEntity.Name & " ").Length)
             End If
 
             tmpEntityFieldDescriptor = GetFieldDescriptorByANYString(strColName, EntityManager)
@@ -42,7 +42,7 @@ Partial Public Class CustomSubEntity
             If tmpEntityFieldDescriptor Is Nothing Then
                 Dim strKey As String = Column.Key
                 If Column.Key.ToUpper.StartsWith(EntityManager.ManagedEntity.Name.ToUpper & " ") Then
-                    strKey = strKey.Substring(strKey.IndexOf(" ") + 1)
+                    strKey = strKey.Substring((EntityManager.ManagedEntity.Name & " ").Length)
                 End If
                 tmpEntityFieldDescriptor = GetFieldDescriptorByANYString(strKey, EntityManager)
             End If
@@ -249,11 +249,12 @@ Partial Public Class CustomSubEntity
                     Return item
                 End If
                 Dim sDummyString As String = "sDummyString"
-
+            Next
+            For Each item In manager.GetCustomEntityFieldDescriptors
                 ' Items whose column names both contain an underscore also match when everything
                 ' before the last underscore agrees. For example "AMOUNT_1" and "AMOUNT_2" both
                 ' reduce to "AMOUNT". The table must equal sTableName, or sTableName with "CUST_"
-                ' in front. Descriptors are checked in order and the first match wins.
+                ' in front. This pass runs only when no exact match was found.
                 If Not item.ColumnName.LastIndexOf("_") = -1 And Not sColumnName.LastIndexOf("_") = -1 Then
                     If sColumnName.ToUpper.Substring(0, sColumnName.LastIndexOf("_")) = _
                        item.ColumnName.ToUpper.Substring(0, item.ColumnName.LastIndexOf("_")) And _
@@ -386,13 +387,16 @@ Partial Public Class CustomSubEntity
 
                 ' The database is locked before the delete and unlocked after it.
                 HostFramework.Database.LockDatabase(CType(2, DatabaseLockReason))
-                HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
-                ' Failures while unlocking or refreshing the schema are ignored. True therefore
-                ' means the delete call returned, not that the schema refresh worked.
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    HostFramework.Fields.RefreshSchema()
-                Catch
+                    HostFramework.CustomEntities.DeleteCustomEntity(EntityDescriptor)
+                Finally
+                    ' Failures while unlocking or refreshing the schema are ignored. True therefore
+                    ' means the delete call returned, not that the schema refresh worked.
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        HostFramework.Fields.RefreshSchema()
+                    Catch
+                    End Try
                 End Try
                 Return True
             Else
@@ -423,13 +427,17 @@ Partial Public Class CustomSubEntity
             If ACTData.CanUserModifyDatabase(HostFramework) Then
                 HostFramework.Database.LockDatabase(CType(4, DatabaseLockReason))
                 DescriptorBaseManager.SuspendNotification()
-                HostFramework.Fields.Delete(GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
                 Try
-                    HostFramework.Database.UnlockDatabase()
-                    ' The refresh lets later descriptor lookups see that the field is gone. Errors
-                    ' here are ignored and the result stays True.
-                    HostFramework.Fields.RefreshSchema()
-                Catch
+                    HostFramework.Fields.Delete(GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, EntityDescriptor, EntityFieldDescriptor))
+                Finally
+                    DescriptorBaseManager.ResumeNotification()
+                    Try
+                        HostFramework.Database.UnlockDatabase()
+                        ' The refresh lets later descriptor lookups see that the field is gone. Errors
+                        ' here are ignored and the result stays True.
+                        HostFramework.Fields.RefreshSchema()
+                    Catch
+                    End Try
                 End Try
                 Return True
             Else
