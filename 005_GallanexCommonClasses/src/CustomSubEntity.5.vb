@@ -511,13 +511,14 @@ Partial Public Class CustomSubEntity
     Public Shared Function SubEntityFieldAdd(ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor, ByVal DefaultFieldDataType As Act.Framework.Database.FieldDataType, ByVal DefaultFieldName As String) As Act.Framework.Database.FieldDescriptor
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                Dim sf As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName)
+                Using sf As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName)
                 If sf.ShowDialog() = DialogResult.OK Then
                     ' The schema is refreshed after OK so the new field is visible to later
                     ' lookups before its descriptor is returned.
                     HostFramework.Fields.RefreshSchema()
                     Return sf.FieldDescriptor
                 End If
+                End Using
                 Return Nothing
             Else
                 If HostFramework.ActDatabase.IsSubscriber Then

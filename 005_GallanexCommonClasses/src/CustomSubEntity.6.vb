@@ -13,7 +13,7 @@ Partial Public Class CustomSubEntity
                                              ByVal EntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor) As Act.Framework.Database.FieldDescriptor
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) = True Then
-                Dim formEntityFields As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
+                Using formEntityFields As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
                 If (formEntityFields.ShowDialog() = DialogResult.OK) Then
                     ' The schema is refreshed before returning, so later lookups through
                     ' HostFramework.Fields see the field the dialog added.
@@ -22,6 +22,7 @@ Partial Public Class CustomSubEntity
                 Else
                     Return Nothing
                 End If
+                End Using
             Else
                 ' A subscriber database gets an informational notice, and any other refusal
                 ' gets a privilege warning. Both cases fall through to return Nothing.

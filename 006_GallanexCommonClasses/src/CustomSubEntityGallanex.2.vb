@@ -68,13 +68,14 @@ Partial Public Class CustomSubEntity
                 ' opens with an empty name. DefaultFieldName must not be Nothing, because ToUpper
                 ' would throw.
                 If DefaultFieldName.ToUpper.StartsWith("BASECONTROL") Then DefaultFieldName = ""
-                Dim frm As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName, TableName)
+                Using frm As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName, TableName)
                 ' The schema is refreshed only when the dialog returns OK, so the new field is
                 ' visible to later calls. Cancel returns Nothing.
                 If frm.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return frm.FieldDescriptor
                 End If
+                End Using
                 Return Nothing
             End If
 
@@ -103,11 +104,12 @@ Partial Public Class CustomSubEntity
                                              ByVal EntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor) As Act.Framework.Database.FieldDescriptor
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                Dim frm As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
+                Using frm As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
                 If frm.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return frm.FieldDescriptor
                 End If
+                End Using
                 Return Nothing
             End If
 

@@ -421,12 +421,16 @@ Partial Public Class CustomSubEntity
             Dim frm As frmSubEntityFieldsGallanex
             If ACTData.CanUserModifyDatabase(HostFramework) Then
                 frm = New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName)
+                Try
                 If frm.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return frm.FieldDescriptor
                 Else
                     Return Nothing
                 End If
+                Finally
+                    frm.Dispose()
+                End Try
             Else
                 If HostFramework.ActDatabase.IsSubscriber Then
                     MessageBox.Show("You cannot make changes to a remote database.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -447,12 +451,16 @@ Partial Public Class CustomSubEntity
             Dim frm As frmSubEntityFieldsGallanex
             If ACTData.CanUserModifyDatabase(HostFramework) Then
                 frm = New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
+                Try
                 If frm.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return frm.FieldDescriptor
                 Else
                     Return Nothing
                 End If
+                Finally
+                    frm.Dispose()
+                End Try
             Else
                 If HostFramework.ActDatabase.IsSubscriber Then
                     MessageBox.Show("You cannot make changes to a remote database.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -460,13 +460,14 @@ Partial Public Class CustomSubEntity
         Try
             'Verify whether the user can modify database
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                Dim SubEntityFieldAddEditGUI As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName)
+                Using SubEntityFieldAddEditGUI As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing, DefaultFieldDataType, DefaultFieldName)
                 ' The schema is refreshed only when the dialog ends with OK. Cancel and missing
                 ' rights both return Nothing, so callers cannot tell them apart.
                 If SubEntityFieldAddEditGUI.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return SubEntityFieldAddEditGUI.FieldDescriptor
                 End If
+                End Using
                 Return Nothing
 
             Else
@@ -499,11 +500,12 @@ Partial Public Class CustomSubEntity
         Try
             'Verify whether the user can modify database
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                Dim SubEntityFieldAddEditGUI As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
+                Using SubEntityFieldAddEditGUI As New frmSubEntityFieldsGallanex(HostFramework, EntityDescriptor, Nothing)
                 If SubEntityFieldAddEditGUI.ShowDialog() = DialogResult.OK Then
                     HostFramework.Fields.RefreshSchema()
                     Return SubEntityFieldAddEditGUI.FieldDescriptor
                 End If
+                End Using
                 Return Nothing
 
             Else
