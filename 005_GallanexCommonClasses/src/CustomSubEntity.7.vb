@@ -260,8 +260,9 @@ Partial Public Class CustomSubEntity
 
         Try
 
-            ' The item is created through the binding source before any picker is shown. The
-            ' Return Nothing paths below neither cancel nor remove it.
+            ' The item is created through the binding source before any picker is shown. A
+            ' cancelled picker cancels it; the other Return Nothing paths below neither cancel
+            ' nor remove it.
             Dim SubEntityItem As CustomSubEntityGallanex = CType(entitybindingsource.AddNew, CustomSubEntityGallanex)
 
 
@@ -281,6 +282,7 @@ Partial Public Class CustomSubEntity
                         Else
                             ' A cancelled picker returns Nothing, which ends the whole add
                             ' with no defaults applied and no form shown.
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -296,6 +298,7 @@ Partial Public Class CustomSubEntity
                         If Not cCompanyList Is Nothing Then
                             SubEntityItem.SetCompanies(cCompanyList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -306,6 +309,7 @@ Partial Public Class CustomSubEntity
                             If Not cCompanyList Is Nothing Then
                                 SubEntityItem.SetCompanies(cCompanyList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If
@@ -317,6 +321,7 @@ Partial Public Class CustomSubEntity
                         If Not cGroupList Is Nothing Then
                             SubEntityItem.SetGroups(cGroupList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -327,6 +332,7 @@ Partial Public Class CustomSubEntity
                             If Not cGroupList Is Nothing Then
                                 SubEntityItem.SetGroups(cGroupList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If
@@ -338,6 +344,7 @@ Partial Public Class CustomSubEntity
                         If Not cOpportunityList Is Nothing Then
                             SubEntityItem.SetOpportunities(cOpportunityList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -348,6 +355,7 @@ Partial Public Class CustomSubEntity
                             If Not cOpportunityList Is Nothing Then
                                 SubEntityItem.SetOpportunities(cOpportunityList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If

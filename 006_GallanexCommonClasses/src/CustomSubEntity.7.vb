@@ -37,9 +37,9 @@ Partial Public Class CustomSubEntity
                     ' record that is current in the host application.
                     If prefsNetwork.GetValue(entityname & ".needtoAsk:current") = "TRUE" Then
                         cContactList = GetContactsfromPicker(HostApplication, HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Contact.Text"), IIf(prefsNetwork.GetValue("ExtendedPickerForm") = "TRUE", True, False), False, False, GallanexEnumorators.ApplicationMode.NewEntityItem)
-                        ' A picker result of Nothing ends the add, and the caller gets
-                        ' Nothing.
-                        If cContactList Is Nothing Then Return Nothing
+                        ' A picker result of Nothing cancels the new item and ends the add,
+                        ' and the caller gets Nothing.
+                        If cContactList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                         cSubEntityItem.SetContacts(cContactList)
                     Else
                         cSubEntityItem.SetContacts(HostFramework.Contacts.GetContactAsContactList(HostApplication.ApplicationState.CurrentContact))
@@ -47,7 +47,7 @@ Partial Public Class CustomSubEntity
                 ElseIf prefsNetwork.GetValue(entityname & ".needtoAsk:type") = "COMPANY" Then
                     If prefsNetwork.GetValue(entityname & ".needtoAsk:current") = "TRUE" Then
                         cCompanyList = GetCompaniesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Company.Text"))
-                        If cCompanyList Is Nothing Then Return Nothing
+                        If cCompanyList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                         cSubEntityItem.SetCompanies(cCompanyList)
                     Else
                         ' Unlike contacts, companies fall back to the picker when the host has
@@ -56,14 +56,14 @@ Partial Public Class CustomSubEntity
                             cSubEntityItem.SetCompanies(HostFramework.Companies.GetCompanyAsCompanyList(HostApplication.ApplicationState.CurrentCompany))
                         Else
                             cCompanyList = GetCompaniesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Company.Text"))
-                            If cCompanyList Is Nothing Then Return Nothing
+                            If cCompanyList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                             cSubEntityItem.SetCompanies(cCompanyList)
                         End If
                     End If
                 ElseIf prefsNetwork.GetValue(entityname & ".needtoAsk:type") = "GROUP" Then
                     If prefsNetwork.GetValue(entityname & ".needtoAsk:current") = "TRUE" Then
                         cGroupList = GetGroupsFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Group.Text"))
-                        If cGroupList Is Nothing Then Return Nothing
+                        If cGroupList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                         cSubEntityItem.SetGroups(cGroupList)
                     Else
                         ' With no current group, the user is asked to pick instead.
@@ -71,14 +71,14 @@ Partial Public Class CustomSubEntity
                             cSubEntityItem.SetGroups(HostFramework.Groups.GetGroupAsGroupList(HostApplication.ApplicationState.CurrentGroup))
                         Else
                             cGroupList = GetGroupsFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Group.Text"))
-                            If cGroupList Is Nothing Then Return Nothing
+                            If cGroupList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                             cSubEntityItem.SetGroups(cGroupList)
                         End If
                     End If
                 ElseIf prefsNetwork.GetValue(entityname & ".needtoAsk:type") = "OPPORTUNITY" Then
                     If prefsNetwork.GetValue(entityname & ".needtoAsk:current") = "TRUE" Then
                         cOpportunityList = GetOpportunitiesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Opportunity.Text"))
-                        If cOpportunityList Is Nothing Then Return Nothing
+                        If cOpportunityList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                         cSubEntityItem.SetOpportunities(cOpportunityList)
                     Else
                         ' With no current opportunity, the user is asked to pick instead.
@@ -86,7 +86,7 @@ Partial Public Class CustomSubEntity
                             cSubEntityItem.SetOpportunities(HostFramework.Opportunities.GetOpportunityAsOpportunityList(HostApplication.ApplicationState.CurrentOpportunity))
                         Else
                             cOpportunityList = GetOpportunitiesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Opportunity.Text"))
-                            If cOpportunityList Is Nothing Then Return Nothing
+                            If cOpportunityList Is Nothing Then entitybindingsource.CancelEdit() : Return Nothing
                             cSubEntityItem.SetOpportunities(cOpportunityList)
                         End If
                     End If

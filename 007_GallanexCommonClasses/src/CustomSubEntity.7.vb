@@ -237,12 +237,13 @@ Partial Public Class CustomSubEntity
                 If prefsNetwork.GetValue(entityname & ".needtoAsk:type") = "CONTACT" Then
                     ' ":current" set to TRUE means always ask through the picker; otherwise the
                     ' record selected in the application is used. A cancelled picker (Nothing)
-                    ' ends the add and returns Nothing.
+                    ' cancels the new item, ends the add and returns Nothing.
                     If prefsNetwork.GetValue(entityname & ".needtoAsk:current") = "TRUE" Then
                         cContactList = GetContactsfromPicker(HostApplication, HostFramework, cNewSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Contact.Text"), False)
                         If Not cContactList Is Nothing Then
                             cNewSubEntityItem.SetContacts(cContactList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -254,6 +255,7 @@ Partial Public Class CustomSubEntity
                         If Not cCompanyList Is Nothing Then
                             cNewSubEntityItem.SetCompanies(cCompanyList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -266,6 +268,7 @@ Partial Public Class CustomSubEntity
                             If Not cCompanyList Is Nothing Then
                                 cNewSubEntityItem.SetCompanies(cCompanyList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If
@@ -276,6 +279,7 @@ Partial Public Class CustomSubEntity
                         If Not cGroupList Is Nothing Then
                             cNewSubEntityItem.SetGroups(cGroupList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -288,6 +292,7 @@ Partial Public Class CustomSubEntity
                             If Not cGroupList Is Nothing Then
                                 cNewSubEntityItem.SetGroups(cGroupList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If
@@ -298,6 +303,7 @@ Partial Public Class CustomSubEntity
                         If Not cOpportunityList Is Nothing Then
                             cNewSubEntityItem.SetOpportunities(cOpportunityList)
                         Else
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         End If
                     Else
@@ -310,6 +316,7 @@ Partial Public Class CustomSubEntity
                             If Not cOpportunityList Is Nothing Then
                                 cNewSubEntityItem.SetOpportunities(cOpportunityList)
                             Else
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             End If
                         End If

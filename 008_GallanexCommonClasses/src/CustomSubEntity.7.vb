@@ -73,9 +73,10 @@ Partial Public Class CustomSubEntity
                     ' record currently open in the host is attached.
                     If prefsNetwork.GetValue(entityname & ".needtoAsk" & ":" & "current") = "TRUE" Then
                         ' A Nothing list from the picker means the user cancelled, and the whole
-                        ' add is abandoned with Nothing returned.
+                        ' add is abandoned: the new item is cancelled and Nothing returned.
                         cContactList = CustomSubEntity.GetContactsfromPicker(HostApplication, HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Contact.Text"), IIf(prefsNetwork.GetValue("ExtendedPickerForm") = "TRUE", True, False), False, False)
                         If cContactList Is Nothing Then '#Cancelled
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         Else
                             cSubEntityItem.SetContacts(cContactList)
@@ -93,6 +94,7 @@ Partial Public Class CustomSubEntity
                     If prefsNetwork.GetValue(entityname & ".needtoAsk" & ":" & "current") = "TRUE" Then
                         cCompanyList = GetCompaniesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Company.Text"))
                         If cCompanyList Is Nothing Then '#Cancelled
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         Else
                             cSubEntityItem.SetCompanies(cCompanyList)
@@ -106,6 +108,7 @@ Partial Public Class CustomSubEntity
                         Else
                             cCompanyList = GetCompaniesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Company.Text"))
                             If cCompanyList Is Nothing Then '#Cancelled
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             Else
                                 cSubEntityItem.SetCompanies(cCompanyList)
@@ -119,6 +122,7 @@ Partial Public Class CustomSubEntity
                     If prefsNetwork.GetValue(entityname & ".needtoAsk" & ":" & "current") = "TRUE" Then
                         cGroupList = GetGroupsFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Group.Text"))
                         If cGroupList Is Nothing Then '#Cancelled
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         Else
                             cSubEntityItem.SetGroups(cGroupList)
@@ -130,6 +134,7 @@ Partial Public Class CustomSubEntity
                         Else
                             cGroupList = GetGroupsFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Group.Text"))
                             If cGroupList Is Nothing Then '#Cancelled
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             Else
                                 cSubEntityItem.SetGroups(cGroupList)
@@ -142,6 +147,7 @@ Partial Public Class CustomSubEntity
                     If prefsNetwork.GetValue(entityname & ".needtoAsk" & ":" & "current") = "TRUE" Then
                         cOpportunityList = GetOpportunitiesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Opportunity.Text"))
                         If cOpportunityList Is Nothing Then '#Cancelled
+                            entitybindingsource.CancelEdit()
                             Return Nothing
                         Else
                             cSubEntityItem.SetOpportunities(cOpportunityList)
@@ -153,6 +159,7 @@ Partial Public Class CustomSubEntity
                         Else
                             cOpportunityList = GetOpportunitiesFromPicker(HostFramework, cSubEntityItem, prefsNetwork.GetValue("ACT.Entity.Opportunity.Text"))
                             If cOpportunityList Is Nothing Then '#Cancelled
+                                entitybindingsource.CancelEdit()
                                 Return Nothing
                             Else
                                 cSubEntityItem.SetOpportunities(cOpportunityList)
