@@ -117,6 +117,8 @@ Partial Public Class CustomSubEntity
                     'check for at least one entity
                     If mCustomSubEntityItem.GetContacts Is Nothing And mCustomSubEntityItem.GetCompanies Is Nothing And mCustomSubEntityItem.GetGroups Is Nothing And mCustomSubEntityItem.GetOpportunities Is Nothing Then
                         MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        entitybindingsource.CancelEdit()
+                        Cursor.Current = Cursors.Default
                         Return Nothing
                     End If
 
@@ -272,10 +274,9 @@ Partial Public Class CustomSubEntity
             Else
                 'reverse the look-up
                 Dim mTotalContactList As Act.Framework.Contacts.ContactList = HostFramework.Contacts.GetContacts
-                ' Upper bound is total minus (found IDs - 1), so 100 contacts with 10 found IDs
-                ' gives bound 91, i.e. 92 slots. Slots that are never filled keep the default
-                ' Guid.
-                Dim mExcludeId(mTotalContactList.Count - (mIdList.Length - 1)) As Guid
+                ' One slot per contact in the total list. Slots that are never filled are
+                ' trimmed before the lookup.
+                Dim mExcludeId(mTotalContactList.Count - 1) As Guid
                 Dim mExcludeCount As Integer = 0
                 'cycle through the global collection to get the contacts not in the filtered collection
                 For Each mContact As Contact In mTotalContactList
@@ -298,6 +299,7 @@ Partial Public Class CustomSubEntity
                     End If
                 Next
                 Dim mReverseList As Act.Framework.Contacts.ContactList
+                ReDim Preserve mExcludeId(mExcludeCount - 1)
                 mReverseList = HostFramework.Contacts.GetContactsByID(Nothing, mExcludeId)
                 Return mReverseList
             End If

@@ -338,10 +338,12 @@ Partial Public Class CustomSubEntity
                         DuplicateItem.SetOpportunities(cOpportunityListDuplicate)
                     End If
 
-                    ' A copy with no link of any kind is refused. Returning here skips any
-                    ' remaining passes, the EventAfterDuplicate event and the cursor reset.
+                    ' A copy with no link of any kind is refused and cancelled. Returning here skips
+                    ' any remaining passes and the EventAfterDuplicate event.
                     If DuplicateItem.GetContacts(Nothing) Is Nothing And DuplicateItem.GetCompanies(Nothing) Is Nothing And DuplicateItem.GetGroups(Nothing) Is Nothing And DuplicateItem.GetOpportunities(Nothing) Is Nothing Then
                         MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        entitybindingsource.CancelEdit()
+                        Windows.Forms.Cursor.Current = Cursors.Default
                         Return Nothing
                     End If
 

@@ -111,6 +111,8 @@ Partial Public Class CustomSubEntity
                     ' passes were already saved.
                     If newEntity.GetContacts Is Nothing And newEntity.GetCompanies Is Nothing And newEntity.GetGroups Is Nothing And newEntity.GetOpportunities Is Nothing Then
                         System.Windows.Forms.MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                        entitybindingsource.CancelEdit()
+                        Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
                         Return Nothing
                     End If
 
@@ -287,10 +289,9 @@ Partial Public Class CustomSubEntity
             If lReverseLookup = True Then
                 Dim allcontacts As Act.Framework.Contacts.ContactList
                 allcontacts = HostFramework.Contacts.GetContacts
-                ' The array has Count - (Length - 1) + 1 slots. For example, 10 contacts and 3
-                ' collected IDs give 9 slots. Slots the loop does not fill are still passed to
+                ' One slot per contact. Slots the loop does not fill are trimmed before
                 ' GetContactsByID.
-                Dim aryContactInverseIDs(allcontacts.Count - (aryContactIDs.Length - 1)) As System.Guid
+                Dim aryContactInverseIDs(allcontacts.Count - 1) As System.Guid
                 Dim j As Integer = 0
                 For Each tmpcontact As Act.Framework.Contacts.Contact In allcontacts
                     Dim FoundID As Boolean = False
@@ -304,8 +305,6 @@ Partial Public Class CustomSubEntity
                     Next
                     If FoundID = False Then
                         Try
-                            ' Storing past the last slot throws. The catch drops that ID and the
-                            ' loop goes on.
                             aryContactInverseIDs(j) = tmpcontact.ID
                             j += 1
                         Catch ex As Exception
@@ -313,6 +312,7 @@ Partial Public Class CustomSubEntity
                         End Try
                     End If
                 Next
+                ReDim Preserve aryContactInverseIDs(j - 1)
                 Return HostFramework.Contacts.GetContactsByID(Nothing, aryContactInverseIDs)
             End If
 

@@ -103,6 +103,7 @@ Partial Public Class CustomSubEntity
                     ' Refused only when all four getters on the new item return Nothing. And
                     ' does not short-circuit, so all four calls run.
                     MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    entitybindingsource.CancelEdit()
                     Return Nothing
                 End If
 

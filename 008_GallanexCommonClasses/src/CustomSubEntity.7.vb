@@ -430,6 +430,7 @@ Partial Public Class CustomSubEntity
                 ' told and Nothing is returned.
                 If newItem.GetContacts Is Nothing And newItem.GetCompanies Is Nothing And newItem.GetGroups Is Nothing And newItem.GetOpportunities Is Nothing Then
                     MessageBox.Show("At least one contact, company, group or opportunity must be attached to duplicate this record.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    entitybindingsource.CancelEdit()
                     Return Nothing
                 End If
 

@@ -43,9 +43,8 @@ Partial Public Class CustomSubEntity
                 ' Reverse lookup returns every contact from HostFramework minus the IDs collected
                 ' above.
                 Dim FirstList As ContactList = HostFramework.Contacts.GetContacts(Nothing)
-                ' With 10 contacts and 3 collected IDs the upper bound is 10 - (3 - 1) = 8, so
-                ' SecondArray has 9 slots. Slots past j keep their default value.
-                Dim SecondArray(FirstList.Count - (arrCustomEntityIDs.Length - 1)) As Guid
+                ' One slot per contact; slots past j are trimmed before the lookup.
+                Dim SecondArray(FirstList.Count - 1) As Guid
                 Dim j As Integer = 0
                 For Each objCont As Framework.Contacts.Contact In FirstList
                     Dim lFound As Boolean = False
@@ -69,7 +68,8 @@ Partial Public Class CustomSubEntity
                     End If
                 Next
 
-                ' j counts the contacts actually stored, and SecondArray can be longer than that.
+                ' j counts the contacts actually stored.
+                ReDim Preserve SecondArray(j - 1)
                 ContactList = HostFramework.Contacts.GetContactsByID(Nothing, SecondArray)
             End If
 
