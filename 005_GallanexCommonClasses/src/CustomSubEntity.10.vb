@@ -171,11 +171,12 @@ Partial Public Class CustomSubEntity
     End Function
 
     ''' <summary>
-    ''' This handler runs on every activation of the picker form, so the fields are added again each
-    ''' time. sender must be a Control that contains a control named listFromGrid whose DataSource
+    ''' This handler runs on the first activation of the picker form only, so the fields are added
+    ''' once. sender must be a Control that contains a control named listFromGrid whose DataSource
     ''' is a ContactList.
     ''' </summary>
     Public Shared Sub oformPicker_Activated(sender As Object, e As EventArgs)
+        RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
 
         Dim listFromGrid As Object = ACTAPPFunctions.FindControlByName("listFromGrid", CType(sender, Control))
         If CommonPlugin.ACTAPP IsNot Nothing Then

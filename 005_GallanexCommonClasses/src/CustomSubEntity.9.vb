@@ -330,10 +330,10 @@ Partial Public Class CustomSubEntity
             End If
 
             If UseExtendedPickerFrom = True Then
-                ' The extended picker is always preloaded with the record's current contacts,
-                ' whatever OpenPickerEmpty says, and the OK result is handed back as is.
+                ' The extended picker is preloaded with the same preselection as the standard
+                ' picker, and the OK result is handed back as is.
                 Dim frmPicker As New frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, sEntityName)
-                frmPicker.SelectedContactList = cCustomSubEntityGallanex.GetContacts()
+                If Not oContactList Is Nothing Then frmPicker.SelectedContactList = oContactList
                 If frmPicker.ShowDialog(HostApplication) = DialogResult.OK Then
                     Return frmPicker.SelectedContactList
                 Else
@@ -415,6 +415,9 @@ Partial Public Class CustomSubEntity
                         ' shows the All Contacts button. Its Abort result is caught further down
                         ' and the picker is reopened with every contact.
                         AddHandler cContactPickerFrm.Activated, AddressOf oformPicker_ActivatedWithButton
+                    Else
+                        cContactPickerFrm = New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), oContactList)
+                        AddHandler cContactPickerFrm.Activated, AddressOf oformPicker_Activated
                     End If
                 Else
                     cContactPickerFrm = New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), oContactList)
@@ -425,9 +428,12 @@ Partial Public Class CustomSubEntity
                 cContactPickerFrm.SelectedContactRequired = True
                 cContactPickerFrm.Text = "Select " & sEntityName
                 Dim DiagRes As DialogResult = cContactPickerFrm.ShowDialog
+                Dim cSelectedContacts As ContactList = Nothing
+                If DiagRes = DialogResult.OK Then cSelectedContacts = cContactPickerFrm.SelectedContacts
+                cContactPickerFrm.Dispose()
                 ' OK returns the dialog's selection; any other result except Abort falls through
                 ' to Nothing.
-                If DiagRes = DialogResult.OK Then Return cContactPickerFrm.SelectedContacts
+                If DiagRes = DialogResult.OK Then Return cSelectedContacts
                 ' Abort comes only from btnAllContacts_Click. The second dialog lists all contacts
                 ' sorted by last then first name, keeps the same preselection and gets no
                 ' Activated handlers, so it has no All Contacts button. Any result other than OK
@@ -436,10 +442,10 @@ Partial Public Class CustomSubEntity
                     cContactPickerFrm = New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(sortCriteria), oContactList)
 
                     If cContactPickerFrm.ShowDialog = DialogResult.OK Then
-                        Return cContactPickerFrm.SelectedContacts
-                    Else
-                        Return Nothing
+                        cSelectedContacts = cContactPickerFrm.SelectedContacts
                     End If
+                    cContactPickerFrm.Dispose()
+                    Return cSelectedContacts
                 Else
                     Return Nothing
                 End If
@@ -464,7 +470,7 @@ Partial Public Class CustomSubEntity
             ' The extra columns and the button are added only when CommonPlugin.ACTAPP is set.
             ' Field descriptors come from CommonPlugin.ACTFM, not from the framework passed to
             ' GetContactsfromPicker.
-            If Not CommonPlugin.ACTAPP Is Nothing Then
+            If Not CommonPlugin.ACTAPP Is Nothing AndAlso ACTAPPFunctions.FindControlByName("btnAllContacts", sender) Is Nothing Then
                 Dim cContactFieldDescriptor As ContactFieldDescriptor
                 Dim objConFramework As ActFramework = CommonPlugin.ACTFM
                 ' Each business field is added as a column only when its descriptor is found, so a

@@ -335,16 +335,20 @@ Partial Public Class CustomSubEntity
 
             Dim oExtendedPicker As Gallanex.Common.Views.frmEntityPicker
             ' The extended picker returns here, so the code below runs only when
-            ' UseExtendedPickerFrom is False.
+            ' UseExtendedPickerFrom is False. It gets the same preselection as the standard one.
             If UseExtendedPickerFrom Then
                 oExtendedPicker = New Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, sEntityName, Nothing, True, HostApplicationType.Act, False, ApplicationMode)
-                oExtendedPicker.SelectedContactList = cCustomSubEntityGallanex.GetContacts()
+                If Not cContacts Is Nothing Then oExtendedPicker.SelectedContactList = cContacts
 
+                Try
                 If oExtendedPicker.ShowDialog(HostApplication) = System.Windows.Forms.DialogResult.OK Then
                     Return oExtendedPicker.SelectedContactList
                 Else
                     Return Nothing
                 End If
+                Finally
+                    oExtendedPicker.Dispose()
+                End Try
             End If
 
             Dim cContactLastNameDesc As Act.Framework.Contacts.ContactFieldDescriptor
@@ -430,16 +434,23 @@ Partial Public Class CustomSubEntity
             oformPicker.SelectedContactRequired = True
             oformPicker.Text = "Select " & sEntityName
             Dim iResult As DialogResult = oformPicker.ShowDialog()
+            Dim cSelectedContacts As Act.Framework.Contacts.ContactList = Nothing
+            If iResult = System.Windows.Forms.DialogResult.OK Then cSelectedContacts = oformPicker.SelectedContacts
+            oformPicker.Dispose()
 
-            If iResult = System.Windows.Forms.DialogResult.OK Then Return oformPicker.SelectedContacts
+            If iResult = System.Windows.Forms.DialogResult.OK Then Return cSelectedContacts
             ' Abort reopens a picker over all contacts, with the same preselection. This second
             ' picker gets no Activated handler.
             If iResult = System.Windows.Forms.DialogResult.Abort Then
                 oformPicker = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(criterias), cContacts)
+                Try
                 iResult = oformPicker.ShowDialog()
                 ' If the second dialog does not return OK, control reaches End Function, which
                 ' returns Nothing.
                 If iResult = System.Windows.Forms.DialogResult.OK Then Return oformPicker.SelectedContacts
+                Finally
+                    oformPicker.Dispose()
+                End Try
             Else
                 Return Nothing
             End If

@@ -103,15 +103,19 @@ Partial Public Class CustomSubEntity
             End If
             'UseGallanexPicker
             If UseExtendedPickerFrom Then
-                ' The extended picker always preselects the sub-entity's current contacts,
-                ' whatever OpenPickerEmpty says. It returns before any Act picker is built.
+                ' The extended picker gets the same preselection as the Act picker. It returns
+                ' before any Act picker is built.
                 Dim frmPickerGallanex As New frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_GROUP, sEntityName, Nothing, True, sEntityName)
-                frmPickerGallanex.SelectedContactList = cCustomSubEntityGallanex.GetContacts
+                If cContactList IsNot Nothing Then frmPickerGallanex.SelectedContactList = cContactList
+                Try
                 If frmPickerGallanex.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Return frmPickerGallanex.SelectedContactList
                 Else
                     Return Nothing
                 End If
+                Finally
+                    frmPickerGallanex.Dispose()
+                End Try
             End If
 
             'UseACTPicker 
@@ -191,16 +195,17 @@ Partial Public Class CustomSubEntity
             oformPicker.SelectedContactRequired = True
             oformPicker.Text = "Select " + sEntityName
             Dim dlgResult As DialogResult = oformPicker.ShowDialog
+            Dim cSelectedContacts As ContactList = Nothing
+            If dlgResult = Windows.Forms.DialogResult.OK Then cSelectedContacts = oformPicker.SelectedContacts
+            oformPicker.Dispose()
             ' Nothing means the user cancelled. It is not an empty selection.
             If dlgResult = Windows.Forms.DialogResult.OK Then
-                Return oformPicker.SelectedContacts
+                Return cSelectedContacts
             ElseIf dlgResult = Windows.Forms.DialogResult.Abort Then
                 oformPicker = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(asSorts), cContactList)
-                If oformPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Return oformPicker.SelectedContacts
-                Else
-                    Return Nothing
-                End If
+                If oformPicker.ShowDialog = Windows.Forms.DialogResult.OK Then cSelectedContacts = oformPicker.SelectedContacts
+                oformPicker.Dispose()
+                Return cSelectedContacts
             Else
                 Return Nothing
             End If
@@ -223,7 +228,7 @@ Partial Public Class CustomSubEntity
             Dim listFromGrid As Object = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
 
             'add further fields from contact instead of stopping with building extended picker form from Action
-            If CommonPlugin.ACTAPP IsNot Nothing Then
+            If CommonPlugin.ACTAPP IsNot Nothing AndAlso ACTAPPFunctions.FindControlByName("btnAllContacts", sender) Is Nothing Then
                 Dim ContactBUSINESS_LINE1 As Act.Framework.Contacts.ContactFieldDescriptor
                 ContactBUSINESS_LINE1 = CommonPlugin.ACTFM.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_LINE1")
                 ' Each descriptor is checked on its own, so a field that cannot be resolved

@@ -110,6 +110,8 @@ Partial Public Class CustomSubEntity
   ''' skipped.
   ''' </summary>
   Public Shared Sub oformPicker_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    ' Activated fires again each time the dialog regains focus; the columns are added once.
+    RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
 
     Dim oBuildRuleList As Object = FindControlByName("listFromGrid", sender)
     ' Add sample Columns

@@ -39,8 +39,7 @@ Partial Public Class CustomSubEntity
     Try
 
       Dim oContactList As ContactList = Nothing
-      ' With OpenPickerEmpty, the default and company pickers open with nothing selected. The
-      ' extended picker below seeds itself from the record either way.
+      ' With OpenPickerEmpty, every picker opens with nothing selected.
       If Not cCustomSubEntityGallanex Is Nothing AndAlso Not OpenPickerEmpty Then
         oContactList = cCustomSubEntityGallanex.GetContacts()
       End If
@@ -51,14 +50,18 @@ Partial Public Class CustomSubEntity
         ' All Contacts button.
         Dim oContactPicker As New frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.CONTACT, sEntityName, Nothing, True, GallanexEnumorators.HostApplicationType.CUSTOMERPORTAL)
 
-        If Not cCustomSubEntityGallanex Is Nothing Then
-          oContactPicker.SelectedContactList = cCustomSubEntityGallanex.GetContacts()
+        If Not oContactList Is Nothing Then
+          oContactPicker.SelectedContactList = oContactList
         End If
+        Try
         If oContactPicker.ShowDialog(HostApplication) = DialogResult.OK Then
           Return oContactPicker.SelectedContactList
         Else
           Return Nothing
         End If
+        Finally
+          oContactPicker.Dispose()
+        End Try
       End If
 #End Region
 #Region " Formats picker Layout. "
@@ -160,19 +163,20 @@ Partial Public Class CustomSubEntity
       ' Abort comes only from the "All Contacts" button, whose handler sets it before closing
       ' the form.
       Dim oResult As DialogResult = oformPicker.ShowDialog()
+      Dim oSelectedContacts As ContactList = Nothing
+      If oResult = DialogResult.OK Then oSelectedContacts = oformPicker.SelectedContacts
+      oformPicker.Dispose()
 
       If oResult = DialogResult.OK Then
-        Return oformPicker.SelectedContacts
+        Return oSelectedContacts
       ElseIf oResult = DialogResult.Abort Then
         ' Reopens the picker over all contacts, sorted, with the same preselection. No Activated
         ' handler is attached to this dialog, so it gets neither the extra columns nor the
         ' button, and Abort cannot come back.
         oformPicker = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(oSortCriteria), oContactList)
-        If oformPicker.ShowDialog() = DialogResult.OK Then
-          Return oformPicker.SelectedContacts
-        Else
-          Return Nothing
-        End If
+        If oformPicker.ShowDialog() = DialogResult.OK Then oSelectedContacts = oformPicker.SelectedContacts
+        oformPicker.Dispose()
+        Return oSelectedContacts
       Else
         Return Nothing
       End If
@@ -193,7 +197,7 @@ Partial Public Class CustomSubEntity
       Dim oList As Object = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
       ' Does nothing unless the plugin's application is set. The columns come from
       ' CommonPlugin.ACTFM, not from the framework the picker was built with.
-      If Not CommonPlugin.ACTAPP Is Nothing Then
+      If Not CommonPlugin.ACTAPP Is Nothing AndAlso ACTAPPFunctions.FindControlByName("btnAllContacts", sender) Is Nothing Then
 
         Dim oDestination As ActFramework = CommonPlugin.ACTFM
 
@@ -483,6 +487,8 @@ Partial Public Class CustomSubEntity
   ''' button.
   ''' </summary>
   Public Shared Sub oformPicker_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    ' Activated fires again each time the dialog regains focus; the columns are added once.
+    RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
     ' oList is late-bound, so DataSource is resolved at run time and must be a ContactList for
     ' the casts below.
     Dim oList As Object = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
