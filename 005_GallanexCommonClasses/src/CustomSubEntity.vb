@@ -32,7 +32,7 @@ Partial Public Class CustomSubEntity
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal CustomTableName As String) As DataTable
         Try
-            Dim oClsConnection As New OleDbConnection
+            Using oClsConnection As New OleDbConnection
             Dim oClsCommand As New OleDbCommand
 
 
@@ -44,11 +44,11 @@ Partial Public Class CustomSubEntity
             oClsCommand.CommandText = "SELECT * FROM [" & Replace(CustomTableName, "]", "]]") & "]"
 
             ' SchemaOnly returns column metadata without reading any rows.
-            Dim oClsReader As OleDbDataReader = oClsCommand.ExecuteReader(CommandBehavior.SchemaOnly)
+            Using oClsReader As OleDbDataReader = oClsCommand.ExecuteReader(CommandBehavior.SchemaOnly)
 
             Dim oClsSchemaTable As DataTable = oClsReader.GetSchemaTable()
 
-            Dim OutputTable As DataTable = New DataTable("CustomTableName")
+            Dim OutputTable As DataTable = New DataTable(CustomTableName)
             Dim cs As New List(Of DataColumn)
 
             If oClsSchemaTable IsNot Nothing Then
@@ -73,6 +73,8 @@ Partial Public Class CustomSubEntity
             oClsConnection.Close()
 
             Return OutputTable
+            End Using
+            End Using
         Catch ex As Exception
             Throw ex
 
@@ -274,6 +276,7 @@ Partial Public Class CustomSubEntity
         Finally
             ' The window is hidden on every exit path, including a rethrown exception.
             ofrm.Hide()
+            ofrm.Dispose()
 
         End Try
 
@@ -342,6 +345,7 @@ Partial Public Class CustomSubEntity
 
         Finally
             ofrm.Hide()
+            ofrm.Dispose()
 
         End Try
 

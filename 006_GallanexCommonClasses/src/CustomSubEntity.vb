@@ -16,16 +16,16 @@ Partial Public Class CustomSubEntity
 
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal CustomTableName As String) As DataTable
         Try
-            Dim conn As New OleDbConnection
+            Using conn As New OleDbConnection
             Dim cmd As New OleDbCommand
             conn.ConnectionString = CurrentConnectionString
             conn.Open()
             cmd.Connection = conn
 
             cmd.CommandText = "SELECT * FROM " & "[" & If(CustomTableName, "").Replace("]", "]]") & "]"
-            Dim dataReader As OleDbDataReader = cmd.ExecuteReader(CommandBehavior.SchemaOnly)
+            Using dataReader As OleDbDataReader = cmd.ExecuteReader(CommandBehavior.SchemaOnly)
             Dim schemaTable As DataTable = dataReader.GetSchemaTable()
-            Dim dtResult As New DataTable("CustomTableName")
+            Dim dtResult As New DataTable(CustomTableName)
             Dim colList As New List(Of DataColumn)
 
             ' Create a list of columns.
@@ -45,6 +45,8 @@ Partial Public Class CustomSubEntity
             dataReader.Close()
             conn.Close()
             Return dtResult
+            End Using
+            End Using
         Catch ex As Exception
             Throw ex
         Finally
@@ -170,6 +172,7 @@ Partial Public Class CustomSubEntity
             Throw
         Finally
             frmP.Hide()
+            frmP.Dispose()
         End Try
         Return 0
     End Function
@@ -214,6 +217,7 @@ Partial Public Class CustomSubEntity
             Throw
         Finally
             frmP.Hide()
+            frmP.Dispose()
         End Try
         Return 0
     End Function

@@ -11,7 +11,7 @@ Partial Public Class CustomSubEntity
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal CustomTableName As String) As DataTable
         'copy a data table from the current database and customized for use when creating a new database
         Try
-            Dim oDataCOnnectionSource As New OleDbConnection
+            Using oDataCOnnectionSource As New OleDbConnection
             Dim oDataCommandSource As New OleDbCommand
             Dim oDataReaderSource As OleDbDataReader
             Dim oschemaTable As DataTable
@@ -26,7 +26,7 @@ Partial Public Class CustomSubEntity
 
             oschemaTable = oDataReaderSource.GetSchemaTable
 
-            CustTable = New DataTable("CustomTableName")
+            CustTable = New DataTable(CustomTableName)
 
             If Not oschemaTable Is Nothing Then
                 Dim newDataColumn As DataColumn
@@ -47,6 +47,7 @@ Partial Public Class CustomSubEntity
             oDataCOnnectionSource.Close()
 
             Return CustTable
+            End Using
         Catch ex As Exception
             Throw (ex)
         Finally
@@ -139,6 +140,7 @@ Partial Public Class CustomSubEntity
             Throw
         Finally
             ProgressBar.Hide()
+            ProgressBar.Dispose()
         End Try
 
     End Function
@@ -188,6 +190,7 @@ Partial Public Class CustomSubEntity
             Throw
         Finally
             ProgressBar.Hide()
+            ProgressBar.Dispose()
         End Try
 
     End Function

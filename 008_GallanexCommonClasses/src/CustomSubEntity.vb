@@ -45,7 +45,7 @@ Partial Public Class CustomSubEntity
                 oDataTable_Columns = oDataReader.GetSchemaTable()
 
 
-                oDataTable = New System.Data.DataTable("CustomTableName")
+                oDataTable = New System.Data.DataTable(CustomTableName)
                 oColumns = New List(Of DataColumn)
 
                 ' If no schema comes back, the result is a table with no columns.
@@ -77,6 +77,7 @@ Partial Public Class CustomSubEntity
         Catch oExcept As Exception
             Throw oExcept
         Finally
+            If OleDbConnection IsNot Nothing Then OleDbConnection.Dispose()
         End Try
 
     End Function
@@ -263,6 +264,7 @@ Partial Public Class CustomSubEntity
             ' Runs on every path, including after the earlier Hide and when an exception is
             ' rethrown.
             oProgressForm.Hide()
+            oProgressForm.Dispose()
         End Try
 
     End Function
@@ -322,6 +324,7 @@ Partial Public Class CustomSubEntity
 
         Finally
             oProgressForm.Hide()
+            oProgressForm.Dispose()
         End Try
     End Function
 
