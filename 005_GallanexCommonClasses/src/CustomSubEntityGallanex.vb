@@ -73,14 +73,138 @@ Partial Public Class CustomSubEntity
                     If cColumn.Visible = True Or sDataMembers.IndexOf(cColumn.DataMember) > -1 Then
                         Dim sValue As String = String.Empty
                         ' Company and group columns are handed to their own routines with the
-                        ' full lists, once per column; every other Tag is handled per contact
-                        ' below.
+                        ' full lists, and parent-record columns are filled, once per column;
+                        ' every other Tag is handled per contact below.
                         Select Case cColumn.Tag
                             Case ACTData.ACTTableName.TBL_COMPANY.ToString
                                 PopulateCustomSubEntityGallanexCellCompany(HostFramework, cRow, cColumn, cCompanies)
 
                             Case ACTData.ACTTableName.TBL_GROUP.ToString
                                 PopulateCustomSubEntityGallanexCellGroup(HostFramework, cRow, cColumn, cGroups)
+
+                            Case ACTData.ACTTableName.TBL_CUSTOM.ToString
+
+                                'THE PARENT ENTITIES CUSTOM GRID...
+
+                                '1) GET PARENT SUBENTITY MANAGER USING THE ENTITY
+                                '   DESCRIPTOR...AND THE ENTITY DESCRIPTOR COMES FROM
+                                '   A FIELD THAT IS ON THIS Sub ENTITY AS PART OF THE
+                                '   SUBENTITY DECLARATION
+                                '
+                                '2) USE PARENT SUBENTITY'S ABILITY TO SEARCH FOR THE
+                                '   PARENT RECORD
+
+                                Dim oParentIDfield As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
+                                Dim oParentNamefield As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
+                                ' Parent ID and name come from the fields aliased
+                                ' ParentEntityID and ParentEntityName on this
+                                ' record. The CType throws InvalidCastException when
+                                ' cEntityManager is not a CustomSubEntityManager,
+                                ' and the outer Catch rethrows it.
+                                oParentIDfield = GetFieldDescriptorByAlias("ParentEntityID", CType(cEntityManager, Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)))
+                                oParentNamefield = GetFieldDescriptorByAlias("ParentEntityName", CType(cEntityManager, Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)))
+
+                                If oParentIDfield IsNot Nothing And oParentNamefield IsNot Nothing Then 'WHY WOULD THEY BE EMPTY
+
+
+                                    Dim sParentEntityName As String = oParentNamefield.GetValue(cCustomSubEntityItem)
+
+                                    If sParentEntityName IsNot Nothing Then
+
+                                        ' A parent of the same entity type as this record is
+                                        ' never looked up.
+                                        If cEntityManager.ManagedEntity.Name <> sParentEntityName Then
+
+                                            Dim oParentEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
+                                            Dim oParentEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+
+                                            '1A) GET ENTITY DESCRIPTOR
+                                            oParentEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
+                                            If oParentEntityDescriptor IsNot Nothing Then
+
+                                                '1B) GET ENTITY MANAGER
+                                                oParentEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oParentEntityDescriptor)
+                                            End If
+
+                                            If oParentEntityManager IsNot Nothing Then
+
+                                                '2A) BUILD FILTER CRITERIA
+                                                Dim tempSortCriteria As SortCriteria() = Nothing
+                                                ' A parent ID field with no value gives an empty
+                                                ' string, which the Guid check below rejects.
+                                                Dim ParentIDvalue As String = Convert.ToString(oParentIDfield.GetValue(cCustomSubEntityItem))
+                                                ' An upper bound of 0 makes a one-element array.
+                                                Dim tempFilterCriteria As Act.Framework.IFilterCriteria() = New Act.Framework.IFilterCriteria(0) {}
+
+                                                ' New Guid throws FormatException for text that is
+                                                ' not a Guid; the Catch below takes that and every
+                                                ' other error in the lookup, so the parent columns
+                                                ' are left as they were.
+                                                Try
+                                                    'Try changing the ID value, should fail if not a Guid
+                                                    Dim i As Guid = New Guid(ParentIDvalue)
+                                                    ' FilterCriteria returns Nothing when no "ID" field
+                                                    ' is found, and that Nothing is passed on in the
+                                                    ' array.
+                                                    tempFilterCriteria(0) = FilterCriteria(oParentEntityManager, "ID", ComparisonFilterCriteria.Operation.EqualTo, New Guid(ParentIDvalue))
+
+                                                    '2B) GET RECORDS WITH FILTER
+                                                    Dim tempEntitylist As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
+                                                    tempEntitylist = GetEntityList(oParentEntityManager, tempSortCriteria, tempFilterCriteria)
+
+                                                    '2C) MAKE SURE ANY FIELDS LOOKED FOR ARE FILLED
+                                                    If tempEntitylist IsNot Nothing Then
+                                                        ' GetEntityList has already added every descriptor,
+                                                        ' so each field appears twice in FieldDescriptors
+                                                        ' and is written twice below with the same value.
+                                                        For Each EntityField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor In oParentEntityManager.GetCustomEntityFieldDescriptors()
+                                                            tempEntitylist.FieldDescriptors.Add(EntityField)
+                                                        Next
+                                                        '2D) GET THE ASSOCIATED Sub ENTITY ROW
+                                                        For Each drParentCustomSubEntitlistItem As CustomSubEntityGallanex In tempEntitylist
+                                                            ' The match is on text, so ParentIDvalue must have
+                                                            ' exactly the form ID.ToString produces; the filter
+                                                            ' above compared it as a Guid, this check does not.
+                                                            If drParentCustomSubEntitlistItem.ID.ToString = ParentIDvalue Then
+
+                                                                '2E) THE PARENT WILL HAVE A FIELD TO FIND AND PULL OUT
+
+                                                                For Each vField As CustomEntityFieldDescriptor In tempEntitylist.FieldDescriptors
+                                                                    Try
+                                                                        Dim sColumn As String
+                                                                        sColumn = GetColumnNameFromDescriptor(CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor))
+                                                                        If cRow.Table.Columns(sColumn) IsNot Nothing Then
+                                                                            If CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem) IsNot Nothing Then
+                                                                                Select Case CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).ACTFieldType
+                                                                                    Case Act.Framework.Database.FieldDataType.Memo
+                                                                                        cRow(sColumn) = Gallanex.Common.Views.RTF.ConvertRTFtoTXT(CStr(CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem)), RTFBox)
+                                                                                    Case Else
+                                                                                        cRow(sColumn) = CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem)
+                                                                                End Select
+                                                                            End If
+                                                                        End If
+                                                                    Catch ex As Exception
+                                                                        ' This rethrow is caught by the Try around the
+                                                                        ' parent lookup, which does nothing with it, so a
+                                                                        ' failing parent field ends the lookup quietly and
+                                                                        ' leaves the remaining parent columns unfilled.
+                                                                        Throw
+                                                                    End Try
+                                                                Next vField
+                                                            End If
+                                                        Next drParentCustomSubEntitlistItem
+
+                                                    End If
+
+                                                Catch ex As Exception
+
+                                                End Try
+                                            End If
+
+                                        End If
+                                    End If
+                                End If
+                                '************************************************************************************
 
                             Case Else
 
@@ -89,11 +213,9 @@ Partial Public Class CustomSubEntity
                                 If cContacts IsNot Nothing Then
 
                                     ' The Tag switch below runs once per linked contact.
-                                    ' Contact fields are joined across contacts, file fields
-                                    ' take the last contact's value, and the parent lookup
-                                    ' repeats with the same result. With no linked contacts
-                                    ' none of these columns is filled, parent-record columns
-                                    ' included.
+                                    ' Contact fields are joined across contacts and file
+                                    ' fields take the last contact's value. With no linked
+                                    ' contacts none of these columns is filled.
                                     For Each cContact As Act.Framework.Contacts.Contact In cContacts
 
                                         Select Case cColumn.Tag
@@ -195,131 +317,6 @@ Partial Public Class CustomSubEntity
 
                                                 End If
 
-                                            Case ACTData.ACTTableName.TBL_CUSTOM.ToString
-
-                                                'THE PARENT ENTITIES CUSTOM GRID...
-
-                                                '1) GET PARENT SUBENTITY MANAGER USING THE ENTITY
-                                                '   DESCRIPTOR...AND THE ENTITY DESCRIPTOR COMES FROM
-                                                '   A FIELD THAT IS ON THIS Sub ENTITY AS PART OF THE
-                                                '   SUBENTITY DECLARATION
-                                                '
-                                                '2) USE PARENT SUBENTITY'S ABILITY TO SEARCH FOR THE
-                                                '   PARENT RECORD
-
-                                                Dim oParentIDfield As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
-                                                Dim oParentNamefield As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
-                                                ' Parent ID and name come from the fields aliased
-                                                ' ParentEntityID and ParentEntityName on this
-                                                ' record. The CType throws InvalidCastException when
-                                                ' cEntityManager is not a CustomSubEntityManager,
-                                                ' and the outer Catch rethrows it.
-                                                oParentIDfield = GetFieldDescriptorByAlias("ParentEntityID", CType(cEntityManager, Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)))
-                                                oParentNamefield = GetFieldDescriptorByAlias("ParentEntityName", CType(cEntityManager, Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex)))
-
-                                                If oParentIDfield IsNot Nothing And oParentNamefield IsNot Nothing Then 'WHY WOULD THEY BE EMPTY
-
-
-                                                    Dim sParentEntityName As String = oParentNamefield.GetValue(cCustomSubEntityItem)
-
-                                                    If sParentEntityName IsNot Nothing Then
-
-                                                        ' A parent of the same entity type as this record is
-                                                        ' never looked up.
-                                                        If cEntityManager.ManagedEntity.Name <> sParentEntityName Then
-
-                                                            Dim oParentEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
-                                                            Dim oParentEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-
-                                                            '1A) GET ENTITY DESCRIPTOR
-                                                            oParentEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
-                                                            If oParentEntityDescriptor IsNot Nothing Then
-
-                                                                '1B) GET ENTITY MANAGER
-                                                                oParentEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(oParentEntityDescriptor)
-                                                            End If
-
-                                                            If oParentEntityManager IsNot Nothing Then
-
-                                                                '2A) BUILD FILTER CRITERIA
-                                                                Dim tempSortCriteria As SortCriteria() = Nothing
-                                                                ' ToString runs outside the inner Try, so a parent
-                                                                ' ID field with no value throws here and leaves the
-                                                                ' method through the outer rethrow.
-                                                                Dim ParentIDvalue As String = oParentIDfield.GetValue(cCustomSubEntityItem).ToString
-                                                                ' An upper bound of 0 makes a one-element array.
-                                                                Dim tempFilterCriteria As Act.Framework.IFilterCriteria() = New Act.Framework.IFilterCriteria(0) {}
-
-                                                                ' New Guid throws FormatException for text that is
-                                                                ' not a Guid; the Catch below takes that and every
-                                                                ' other error in the lookup, so the parent columns
-                                                                ' are left as they were.
-                                                                Try
-                                                                    'Try changing the ID value, should fail if not a Guid
-                                                                    Dim i As Guid = New Guid(ParentIDvalue)
-                                                                    ' FilterCriteria returns Nothing when no "ID" field
-                                                                    ' is found, and that Nothing is passed on in the
-                                                                    ' array.
-                                                                    tempFilterCriteria(0) = FilterCriteria(oParentEntityManager, "ID", ComparisonFilterCriteria.Operation.EqualTo, New Guid(ParentIDvalue))
-
-                                                                    '2B) GET RECORDS WITH FILTER
-                                                                    Dim tempEntitylist As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = Nothing
-                                                                    tempEntitylist = GetEntityList(oParentEntityManager, tempSortCriteria, tempFilterCriteria)
-
-                                                                    '2C) MAKE SURE ANY FIELDS LOOKED FOR ARE FILLED
-                                                                    If tempEntitylist IsNot Nothing Then
-                                                                        ' GetEntityList has already added every descriptor,
-                                                                        ' so each field appears twice in FieldDescriptors
-                                                                        ' and is written twice below with the same value.
-                                                                        For Each EntityField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor In oParentEntityManager.GetCustomEntityFieldDescriptors()
-                                                                            tempEntitylist.FieldDescriptors.Add(EntityField)
-                                                                        Next
-                                                                        '2D) GET THE ASSOCIATED Sub ENTITY ROW
-                                                                        For Each drParentCustomSubEntitlistItem As CustomSubEntityGallanex In tempEntitylist
-                                                                            ' The match is on text, so ParentIDvalue must have
-                                                                            ' exactly the form ID.ToString produces; the filter
-                                                                            ' above compared it as a Guid, this check does not.
-                                                                            If drParentCustomSubEntitlistItem.ID.ToString = ParentIDvalue Then
-
-                                                                                '2E) THE PARENT WILL HAVE A FIELD TO FIND AND PULL OUT
-
-                                                                                For Each vField As CustomEntityFieldDescriptor In tempEntitylist.FieldDescriptors
-                                                                                    Try
-                                                                                        Dim sColumn As String
-                                                                                        sColumn = GetColumnNameFromDescriptor(CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor))
-                                                                                        If cRow.Table.Columns(sColumn) IsNot Nothing Then
-                                                                                            If CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem) IsNot Nothing Then
-                                                                                                Select Case CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).ACTFieldType
-                                                                                                    Case Act.Framework.Database.FieldDataType.Memo
-                                                                                                        cRow(sColumn) = Gallanex.Common.Views.RTF.ConvertRTFtoTXT(CStr(CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem)), RTFBox)
-                                                                                                    Case Else
-                                                                                                        cRow(sColumn) = CType(vField, Act.Framework.CustomEntities.CustomEntityFieldDescriptor).GetValue(drParentCustomSubEntitlistItem)
-                                                                                                End Select
-                                                                                            End If
-                                                                                        End If
-                                                                                    Catch ex As Exception
-                                                                                        ' This rethrow is caught by the Try around the
-                                                                                        ' parent lookup, which does nothing with it, so a
-                                                                                        ' failing parent field ends the lookup quietly and
-                                                                                        ' leaves the remaining parent columns unfilled.
-                                                                                        Throw
-                                                                                    End Try
-                                                                                Next vField
-                                                                            End If
-                                                                        Next drParentCustomSubEntitlistItem
-
-                                                                    End If
-
-                                                                Catch ex As Exception
-
-                                                                End Try
-                                                            End If
-
-                                                        End If
-                                                    End If
-                                                End If
-                                                '************************************************************************************
-
                                             Case ACTData.ACTTableName.TBL_HISTORY.ToString
 
                                             Case ACTData.ACTTableName.TBL_NOTE.ToString
@@ -361,11 +358,9 @@ Partial Public Class CustomSubEntity
                                     Case Act.Framework.Database.FieldDataType.File
                                         'do nothing at this time and see what happens...
                                     Case Else
-                                        ' Not ... = Nothing compares loosely, so 0, False, an
-                                        ' empty string or a default date count as Nothing and
-                                        ' are not written, and the cell keeps its earlier
-                                        ' value.
-                                        If Not vField.GetValue(cCustomSubEntityItem) = Nothing Then
+                                        ' An empty string is not written and the cell keeps its
+                                        ' earlier value; 0, False or a default date are written.
+                                        If Not (TypeOf vField.GetValue(cCustomSubEntityItem) Is String AndAlso CStr(vField.GetValue(cCustomSubEntityItem)) = String.Empty) Then
                                             cRow(sColumn) = vField.GetValue(cCustomSubEntityItem)
                                         End If
                                 End Select

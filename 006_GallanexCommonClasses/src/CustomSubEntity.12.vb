@@ -62,13 +62,101 @@ Partial Public Class CustomSubEntity
           ' "LastName", and an empty DataMember always matches.
           If cCol.Visible = True = True Or sDataMembers.IndexOf(cCol.DataMember) > -1 Then
             Dim sData As String = String.Empty
-            ' Company and group columns are filled once per column from their lists. Every other
-            ' tag is handled once per linked contact.
+            ' Company and group columns are filled once per column from their lists, and so are
+            ' parent-record columns. Every other tag is handled once per linked contact.
             Select Case cCol.Tag
               Case ACTData.ACTTableName.TBL_COMPANY.ToString
                 CustomSubEntity.PopulateCustomSubEntityGallanexCellCompany(HostFramework, cRow, cCol, cl3)
               Case ACTData.ACTTableName.TBL_GROUP.ToString
                 CustomSubEntity.PopulateCustomSubEntityGallanexCellGroup(HostFramework, cRow, cCol, cl2)
+              ' Parent-record columns are filled once per column: this reads the ParentEntityID
+              ' and ParentEntityName alias fields and copies the parent's values only when the
+              ' parent is a different entity from the managed one.
+              Case ACTData.ACTTableName.TBL_CUSTOM.ToString
+                Dim ParentEntityIDFieldDescriptor As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(
+                      "ParentEntityID", cEntityManager)
+
+                Dim ParentEntityNameFieldDescriptor As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(
+                      "ParentEntityName", cEntityManager)
+                If Not ParentEntityIDFieldDescriptor Is Nothing And Not ParentEntityNameFieldDescriptor Is Nothing Then
+
+                  Dim cParentEntityName As String = ParentEntityNameFieldDescriptor.GetValue(cSubEntityItem)
+                  If Not cParentEntityName Is Nothing Then
+                    If cEntityManager.ManagedEntity.Name <> cParentEntityName Then
+                      Dim cParentEntityDesc As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
+                      Dim cParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+                      cParentEntityDesc = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework,
+                                                                                                        cParentEntityName)
+                      If Not cParentEntityDesc Is Nothing Then
+                        cParentEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(
+                                                                                                    cParentEntityDesc)
+                      End If
+
+                      If Not cParentEntityManager Is Nothing Then
+
+                        ' A parent ID with no value gives an empty string, which the Guid
+                        ' check below rejects.
+                        Dim s_ParentEntityID As String =
+                                            Convert.ToString(ParentEntityIDFieldDescriptor.GetValue(cSubEntityItem))
+                        Dim filters_Ch(0) As IFilterCriteria
+                        Try
+                          ' Text that is not a GUID throws here and is caught by the
+                          ' empty handler below, so the parent columns stay as they
+                          ' were.
+                          Dim ParentEntityID = New System.Guid(s_ParentEntityID)
+                          filters_Ch(0) =
+                            Gallanex.Common.Classes.CustomSubEntity.FilterCriteria(cParentEntityManager,
+                                                                                "ID",
+                                                                                ComparisonFilterCriteria.Operation.Equals,
+                                                                                New Guid(s_ParentEntityID))
+
+                          Dim clParent As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
+                          clParent = Gallanex.Common.Classes.CustomSubEntity.GetEntityList(cParentEntityManager,
+                                                                                  arrSortCriteria,
+                                                                                  filters_Ch)
+                          If Not clParent Is Nothing Then
+                            Dim arr_etd_descriptors As CustomEntityFieldDescriptor() = cParentEntityManager.
+                                    GetCustomEntityFieldDescriptors()
+                            For Each etd_descriptor As CustomEntityFieldDescriptor In arr_etd_descriptors
+                              clParent.FieldDescriptors.Add(etd_descriptor)
+                            Next
+                            For Each cItem As CustomSubEntityGallanex In clParent
+                              'check ID 
+                              If cItem.ID.ToString = s_ParentEntityID Then
+                                For Each cField As CustomEntityFieldDescriptor In clParent.FieldDescriptors
+                                  Try
+                                    Dim sColumnName As String = Gallanex.Common.Classes.CustomSubEntity.
+                                                                      GetColumnNameFromDescriptor(cField)
+                                    ' Only columns present in the table are filled. Null
+                                    ' parent values leave the cell unchanged.
+                                    If Not cRow.Table.Columns(sColumnName) Is Nothing Then
+                                      If Not cField.GetValue(cItem) Is Nothing Then
+                                        Select Case cField.ACTFieldType
+                                          Case FieldDataType.RTFText
+                                            cRow(sColumnName) = RTF.ConvertRTFtoTXT(
+                                                                                    cField.GetValue(cItem), RTFBox)
+                                          Case Else
+                                            cRow(sColumnName) = cField.GetValue(cItem)
+                                        End Select
+                                      End If
+                                    End If
+                                  Catch exi As Exception
+                                    ' The rethrow lands in the empty handler of the
+                                    ' parent lookup, so the remaining parent fields are
+                                    ' skipped.
+                                    Throw
+                                  End Try
+                                Next
+                              End If
+                            Next
+                          End If
+                        Catch ex As Exception
+
+                        End Try
+                      End If
+                    End If
+                  End If
+                End If
               Case Else
                 If Not cl Is Nothing Then
                   ' Text values of one column are joined across all linked contacts in ascending
@@ -155,97 +243,6 @@ Partial Public Class CustomSubEntity
                         End If
 
 
-                      ' This branch runs once per linked contact, so the parent record is looked
-                      ' up again for each contact, and never when the record has no contacts. It
-                      ' reads the ParentEntityID and ParentEntityName alias fields and copies
-                      ' the parent's values only when the parent is a different entity from the
-                      ' managed one.
-                      Case ACTData.ACTTableName.TBL_CUSTOM.ToString
-                        Dim ParentEntityIDFieldDescriptor As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(
-                              "ParentEntityID", cEntityManager)
-
-                        Dim ParentEntityNameFieldDescriptor As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(
-                              "ParentEntityName", cEntityManager)
-                        If Not ParentEntityIDFieldDescriptor Is Nothing And Not ParentEntityNameFieldDescriptor Is Nothing Then
-
-                          Dim cParentEntityName As String = ParentEntityNameFieldDescriptor.GetValue(cSubEntityItem)
-                          If Not cParentEntityName Is Nothing Then
-                            If cEntityManager.ManagedEntity.Name <> cParentEntityName Then
-                              Dim cParentEntityDesc As Act.Framework.CustomEntities.CustomEntityDescriptor = Nothing
-                              Dim cParentEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-                              cParentEntityDesc = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework,
-                                                                                                                cParentEntityName)
-                              If Not cParentEntityDesc Is Nothing Then
-                                cParentEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(
-                                                                                                            cParentEntityDesc)
-                              End If
-
-                              If Not cParentEntityManager Is Nothing Then
-
-                                ' The stored parent ID must be non-null here. This line is
-                                ' outside the inner Try, so an error here ends the whole row
-                                ' fill.
-                                Dim s_ParentEntityID As String =
-                                                    ParentEntityIDFieldDescriptor.GetValue(cSubEntityItem).ToString
-                                Dim filters_Ch(0) As IFilterCriteria
-                                Try
-                                  ' Text that is not a GUID throws here and is caught by the
-                                  ' empty handler below, so the parent columns stay as they
-                                  ' were.
-                                  Dim ParentEntityID = New System.Guid(s_ParentEntityID)
-                                  filters_Ch(0) =
-                                    Gallanex.Common.Classes.CustomSubEntity.FilterCriteria(cParentEntityManager,
-                                                                                        "ID",
-                                                                                        ComparisonFilterCriteria.Operation.Equals,
-                                                                                        New Guid(s_ParentEntityID))
-
-                                  Dim clParent As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
-                                  clParent = Gallanex.Common.Classes.CustomSubEntity.GetEntityList(cParentEntityManager,
-                                                                                          arrSortCriteria,
-                                                                                          filters_Ch)
-                                  If Not clParent Is Nothing Then
-                                    Dim arr_etd_descriptors As CustomEntityFieldDescriptor() = cParentEntityManager.
-                                            GetCustomEntityFieldDescriptors()
-                                    For Each etd_descriptor As CustomEntityFieldDescriptor In arr_etd_descriptors
-                                      clParent.FieldDescriptors.Add(etd_descriptor)
-                                    Next
-                                    For Each cItem As CustomSubEntityGallanex In clParent
-                                      'check ID 
-                                      If cItem.ID.ToString = s_ParentEntityID Then
-                                        For Each cField As CustomEntityFieldDescriptor In clParent.FieldDescriptors
-                                          Try
-                                            Dim sColumnName As String = Gallanex.Common.Classes.CustomSubEntity.
-                                                                              GetColumnNameFromDescriptor(cField)
-                                            ' Only columns present in the table are filled. Null
-                                            ' parent values leave the cell unchanged.
-                                            If Not cRow.Table.Columns(sColumnName) Is Nothing Then
-                                              If Not cField.GetValue(cItem) Is Nothing Then
-                                                Select Case cField.ACTFieldType
-                                                  Case FieldDataType.RTFText
-                                                    cRow(sColumnName) = RTF.ConvertRTFtoTXT(
-                                                                                            cField.GetValue(cItem), RTFBox)
-                                                  Case Else
-                                                    cRow(sColumnName) = cField.GetValue(cItem)
-                                                End Select
-                                              End If
-                                            End If
-                                          Catch exi As Exception
-                                            ' The rethrow lands in the empty handler of the
-                                            ' parent lookup, so the remaining parent fields are
-                                            ' skipped.
-                                            Throw
-                                          End Try
-                                        Next
-                                      End If
-                                    Next
-                                  End If
-                                Catch ex As Exception
-
-                                End Try
-                              End If
-                            End If
-                          End If
-                        End If
                       Case ACTData.ACTTableName.TBL_HISTORY.ToString
                         Continue For
                       Case ACTData.ACTTableName.TBL_NOTE.ToString
@@ -279,10 +276,9 @@ Partial Public Class CustomSubEntity
                     cRow(sTestColumnName) = RTF.ConvertRTFtoTXT(sStringList, RTFBox)
                   Case FieldDataType.Binary
                   Case Else
-                    ' Comparing an Object with Nothing treats Nothing as the default of the
-                    ' value's type, so empty strings and zero values are not written and the
-                    ' cell keeps its earlier content.
-                    If Not rowProperty.GetValue(cSubEntityItem) = Nothing Then
+                    ' An empty string is not written and the cell keeps its earlier content;
+                    ' zero, False or a default date are written.
+                    If Not (TypeOf rowProperty.GetValue(cSubEntityItem) Is String AndAlso CStr(rowProperty.GetValue(cSubEntityItem)) = String.Empty) Then
                       cRow(sTestColumnName) = rowProperty.GetValue(cSubEntityItem)
                     End If
                 End Select

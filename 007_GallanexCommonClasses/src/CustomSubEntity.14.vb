@@ -53,8 +53,9 @@ Partial Public Class CustomSubEntity
                            Dim sValue As String = String.Empty
                 
                            ' The column Tag names the source table. Company and group columns go
-                           ' to their own helpers once per column, and every other tag is
-                           ' evaluated once per linked contact.
+                           ' to their own helpers once per column, parent-record columns are
+                           ' filled once per column, and every other tag is evaluated once per
+                           ' linked contact.
                            Select Case cColumn.Tag
                                Case ACTData.ACTTableName.TBL_COMPANY.ToString
                                    PopulateCustomSubEntityGallanexCellCompany(HostFramework, cRow, cColumn, COLst)
@@ -62,6 +63,113 @@ Partial Public Class CustomSubEntity
                                Case ACTData.ACTTableName.TBL_GROUP.ToString
                                    PopulateCustomSubEntityGallanexCellGroup(HostFramework, cRow, cColumn, GRPLst)
 
+                               Case ACTData.ACTTableName.TBL_CUSTOM.ToString
+                                   Dim cParentEntityIDFD As CustomEntityFieldDescriptor = Nothing
+                                   Dim cParentEntityNameFD As CustomEntityFieldDescriptor = Nothing
+
+                                   ' The parent link is read from the fields aliased
+                                   ' "ParentEntityID" and "ParentEntityName". Both must
+                                   ' exist, or the parent columns are skipped.
+                                   cParentEntityIDFD = GetFieldDescriptorByAlias("ParentEntityID", cEntityManager)
+                                   cParentEntityNameFD = GetFieldDescriptorByAlias("ParentEntityName", cEntityManager)
+
+
+                                   If Not cParentEntityIDFD Is Nothing And Not cParentEntityNameFD Is Nothing Then
+                                       Dim sParentEntityName As String = cParentEntityNameFD.GetValue(cSubEntityItem)
+                                       If Not sParentEntityName Is Nothing Then
+                                           ' Parent columns are filled only when the named
+                                           ' parent is a different entity type from this one.
+                                           If cEntityManager.ManagedEntity.Name <> sParentEntityName Then
+                                               'OK, the fields must have setup some kind of relationship to another custom entity,
+                                               'we need to get the values into the row if present
+                                               Dim cCustomEntityDescriptor As CustomEntityDescriptor = Nothing
+                                               Dim cCustomSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+
+                                               cCustomEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
+
+                                               ' The parent name must resolve to a custom entity
+                                               ' descriptor and then to a sub-entity manager, or
+                                               ' the parent columns are skipped.
+                                               If Not cCustomEntityDescriptor Is Nothing Then
+                                                   cCustomSubEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(cCustomEntityDescriptor)
+                                               End If
+
+                                               If Not cCustomSubEntityManager Is Nothing Then
+                                                   '*** Note, we should only attempt to populate these fields if the Parent Entity is a custom entity
+                                                   Dim cSortCriteria As SortCriteria() = Nothing
+                                                   Dim sParentEntityID As String = Convert.ToString(cParentEntityIDFD.GetValue(cSubEntityItem))
+                                                   Dim cFilterCriteria(0) As IFilterCriteria
+                                                   Try
+                                                       ' A parent ID that is not a valid GUID throws here
+                                                       ' and is swallowed below, leaving the parent columns
+                                                       ' unfilled for this row.
+                                                       Dim gParentEntityID As New Guid(sParentEntityID)
+                                                       cFilterCriteria(0) = FilterCriteria(cCustomSubEntityManager, "ID", 0, New Guid(sParentEntityID))
+
+                                                       Dim phcEntityList As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
+                                                       ' The list is filtered on the parent's ID, so it
+                                                       ' holds at most the matching parent record.
+                                                       phcEntityList = GetEntityList(cCustomSubEntityManager, cSortCriteria, cFilterCriteria)
+
+                                                       If Not phcEntityList Is Nothing Then
+                                                           Dim cCustomEntityFD As CustomEntityFieldDescriptor
+                                                           '*** Add the fielddescriptors for this custom entity to populate the custom columns from.
+                                                           For Each cCustomEntityFD In cCustomSubEntityManager.GetCustomEntityFieldDescriptors
+                                                               phcEntityList.FieldDescriptors.Add(cCustomEntityFD)
+                                                           Next
+
+
+                                                           '*** Populate the Custom columns
+                                                           Dim ccsEntity As CustomSubEntityGallanex
+                                                           For Each ccsEntity In phcEntityList
+                                                               ' The match is on string text, so the stored parent
+                                                               ' ID must have the same text form that ID.ToString
+                                                               ' produces.
+                                                               If ccsEntity.ID.ToString = sParentEntityID Then
+                                                                   '*********************************************************************************************************************************************************************************************************************************************
+                                                                   Dim ccFD As CustomEntityFieldDescriptor
+                                                                   For Each ccFD In phcEntityList.FieldDescriptors
+                                                                       Dim sCustomColumnName As String = ""
+                                                                       Try
+                                                                           ' Parent fields whose derived column name is absent
+                                                                           ' from the table are skipped.
+                                                                           sCustomColumnName = GetColumnNameFromDescriptor(ccFD)
+                                                                           If Not cRow.Table.Columns(sCustomColumnName) Is Nothing Then
+                                                                               If Not ccFD.GetValue(ccsEntity) Is Nothing Then
+                                                                                   Select Case ccFD.ACTFieldType
+                                                                                       Case ACT.Framework.Database.FieldDataType.Memo
+                                                                                           ' Memo fields hold RTF and are converted to plain
+                                                                                           ' text through RTFBox, so a RichTextBox must be
+                                                                                           ' supplied whenever memo columns are filled.
+                                                                                           cRow(sCustomColumnName) = RTF.ConvertRTFtoTXT(ccFD.GetValue(ccsEntity), RTFBox)
+                                                                                       Case Else
+                                                                                           cRow(sCustomColumnName) = ccFD.GetValue(ccsEntity)
+                                                                                   End Select
+                                                                               End If
+                                                                           Else
+                                                                               'skip this one, you dont need it.
+
+                                                                           End If
+                                                                       Catch ex As Exception
+                                                                           ' This rethrow lands in the catch after the parent
+                                                                           ' lookup, which discards it, so one failing parent
+                                                                           ' field stops the remaining parent columns from
+                                                                           ' being filled for this row.
+                                                                           Throw
+                                                                       End Try
+                                                                   Next
+
+                                                               End If
+                                                           Next
+                                                       End If
+                                                       '*********************************************************************************************************************************************************************************************************************************************
+                                                   Catch ex As Exception
+                                                       'no luck can't get them, you are SOOL
+                                                   End Try
+                                               End If
+                                           End If
+                                       End If
+                                   End If
                                Case Else
                                    ' With no linked contacts, contact-sourced columns are left
                                    ' untouched.
@@ -157,113 +265,6 @@ Partial Public Class CustomSubEntity
                                                            End Try
                                                        End If
                                                    End If
-                                               Case ACTData.ACTTableName.TBL_CUSTOM.ToString
-                                                   Dim cParentEntityIDFD As CustomEntityFieldDescriptor = Nothing
-                                                   Dim cParentEntityNameFD As CustomEntityFieldDescriptor = Nothing
-
-                                                   ' The parent link is read from the fields aliased
-                                                   ' "ParentEntityID" and "ParentEntityName". Both must
-                                                   ' exist, or the parent columns are skipped.
-                                                   cParentEntityIDFD = GetFieldDescriptorByAlias("ParentEntityID", cEntityManager)
-                                                   cParentEntityNameFD = GetFieldDescriptorByAlias("ParentEntityName", cEntityManager)
-
-
-                                                   If Not cParentEntityIDFD Is Nothing And Not cParentEntityNameFD Is Nothing Then
-                                                       Dim sParentEntityName As String = cParentEntityNameFD.GetValue(cSubEntityItem)
-                                                       If Not sParentEntityName Is Nothing Then
-                                                           ' Parent columns are filled only when the named
-                                                           ' parent is a different entity type from this one.
-                                                           If cEntityManager.ManagedEntity.Name <> sParentEntityName Then
-                                                               'OK, the fields must have setup some kind of relationship to another custom entity,
-                                                               'we need to get the values into the row if present
-                                                               Dim cCustomEntityDescriptor As CustomEntityDescriptor = Nothing
-                                                               Dim cCustomSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-
-                                                               cCustomEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
-
-                                                               ' The parent name must resolve to a custom entity
-                                                               ' descriptor and then to a sub-entity manager, or
-                                                               ' the parent columns are skipped.
-                                                               If Not cCustomEntityDescriptor Is Nothing Then
-                                                                   cCustomSubEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(cCustomEntityDescriptor)
-                                                               End If
-
-                                                               If Not cCustomSubEntityManager Is Nothing Then
-                                                                   '*** Note, we should only attempt to populate these fields if the Parent Entity is a custom entity
-                                                                   Dim cSortCriteria As SortCriteria() = Nothing
-                                                                   Dim sParentEntityID As String = cParentEntityIDFD.GetValue(cSubEntityItem).ToString
-                                                                   Dim cFilterCriteria(0) As IFilterCriteria
-                                                                   Try
-                                                                       ' A parent ID that is not a valid GUID throws here
-                                                                       ' and is swallowed below, leaving the parent columns
-                                                                       ' unfilled for this row.
-                                                                       Dim gParentEntityID As New Guid(sParentEntityID)
-                                                                       cFilterCriteria(0) = FilterCriteria(cCustomSubEntityManager, "ID", 0, New Guid(sParentEntityID))
-
-                                                                       Dim phcEntityList As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
-                                                                       ' The list is filtered on the parent's ID, so it
-                                                                       ' holds at most the matching parent record.
-                                                                       phcEntityList = GetEntityList(cCustomSubEntityManager, cSortCriteria, cFilterCriteria)
-
-                                                                       If Not phcEntityList Is Nothing Then
-                                                                           Dim cCustomEntityFD As CustomEntityFieldDescriptor
-                                                                           '*** Add the fielddescriptors for this custom entity to populate the custom columns from.
-                                                                           For Each cCustomEntityFD In cCustomSubEntityManager.GetCustomEntityFieldDescriptors
-                                                                               phcEntityList.FieldDescriptors.Add(cCustomEntityFD)
-                                                                           Next
-
-
-                                                                           '*** Populate the Custom columns
-                                                                           Dim ccsEntity As CustomSubEntityGallanex
-                                                                           For Each ccsEntity In phcEntityList
-                                                                               ' The match is on string text, so the stored parent
-                                                                               ' ID must have the same text form that ID.ToString
-                                                                               ' produces.
-                                                                               If ccsEntity.ID.ToString = sParentEntityID Then
-                                                                                   '*********************************************************************************************************************************************************************************************************************************************
-                                                                                   Dim ccFD As CustomEntityFieldDescriptor
-                                                                                   For Each ccFD In phcEntityList.FieldDescriptors
-                                                                                       Dim sCustomColumnName As String = ""
-                                                                                       Try
-                                                                                           ' Parent fields whose derived column name is absent
-                                                                                           ' from the table are skipped.
-                                                                                           sCustomColumnName = GetColumnNameFromDescriptor(ccFD)
-                                                                                           If Not cRow.Table.Columns(sCustomColumnName) Is Nothing Then
-                                                                                               If Not ccFD.GetValue(ccsEntity) Is Nothing Then
-                                                                                                   Select Case ccFD.ACTFieldType
-                                                                                                       Case ACT.Framework.Database.FieldDataType.Memo
-                                                                                                           ' Memo fields hold RTF and are converted to plain
-                                                                                                           ' text through RTFBox, so a RichTextBox must be
-                                                                                                           ' supplied whenever memo columns are filled.
-                                                                                                           cRow(sCustomColumnName) = RTF.ConvertRTFtoTXT(ccFD.GetValue(ccsEntity), RTFBox)
-                                                                                                       Case Else
-                                                                                                           cRow(sCustomColumnName) = ccFD.GetValue(ccsEntity)
-                                                                                                   End Select
-                                                                                               End If
-                                                                                           Else
-                                                                                               'skip this one, you dont need it.
-
-                                                                                           End If
-                                                                                       Catch ex As Exception
-                                                                                           ' This rethrow lands in the catch after the parent
-                                                                                           ' lookup, which discards it, so one failing parent
-                                                                                           ' field stops the remaining parent columns from
-                                                                                           ' being filled for this row.
-                                                                                           Throw
-                                                                                       End Try
-                                                                                   Next
-
-                                                                               End If
-                                                                           Next
-                                                                       End If
-                                                                       '*********************************************************************************************************************************************************************************************************************************************
-                                                                   Catch ex As Exception
-                                                                       'no luck can't get them, you are SOOL
-                                                                   End Try
-                                                               End If
-                                                           End If
-                                                       End If
-                                                   End If
                                                Case ACTData.ACTTableName.TBL_HISTORY.ToString
                                                Case ACTData.ACTTableName.TBL_NOTE.ToString
                                                Case ACTData.ACTTableName.TBL_OPPORTUNITY.ToString
@@ -299,10 +300,10 @@ Partial Public Class CustomSubEntity
                                        Case ACT.Framework.Database.FieldDataType.Blob
 
                                        Case Else
-                                           ' Under VB's late-bound comparison an empty string or
-                                           ' a numeric zero equals Nothing, so such values are
-                                           ' not written and the cell keeps what it held before.
-                                           If Not cFieldDescriptor.GetValue(cSubEntityItem) = Nothing Then
+                                           ' An empty string is not written and the cell keeps
+                                           ' what it held before; zero, False or a default date
+                                           ' are written.
+                                           If Not (TypeOf cFieldDescriptor.GetValue(cSubEntityItem) Is String AndAlso CStr(cFieldDescriptor.GetValue(cSubEntityItem)) = String.Empty) Then
                                                cRow(sColumnName) = cFieldDescriptor.GetValue(cSubEntityItem)
                                            End If
                                    End Select

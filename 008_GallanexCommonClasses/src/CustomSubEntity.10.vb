@@ -223,14 +223,98 @@ Partial Public Class CustomSubEntity
 						Select Case cColumn.Tag
 							Case ACTData.ACTTableName.TBL_COMPANY.ToString : PopulateCustomSubEntityGallanexCellCompany(HostFramework, cRow, cColumn, CompanyList)
 							Case ACTData.ACTTableName.TBL_GROUP.ToString : PopulateCustomSubEntityGallanexCellGroup(HostFramework, cRow, cColumn, GroupList)
+							Case ACTData.ACTTableName.TBL_CUSTOM.ToString
+								Dim cParentEntityIndex As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityID", cEntityManager)
+								Dim cParentEntityNameDesc As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityName", cEntityManager)
+
+								' The parent lookup needs both the ParentEntityID
+								' and ParentEntityName fields on this entity.
+								' Records whose parent name equals this entity's own
+								' name are skipped.
+								If Not (cParentEntityIndex Is Nothing) And Not (cParentEntityNameDesc Is Nothing) Then
+
+									Dim sParentEntityName As String = CType(cParentEntityNameDesc.GetValue(cSubEntityItem), String)
+
+									If Not (sParentEntityName Is Nothing) Then
+										If Not (cEntityManager.ManagedEntity.Name = sParentEntityName) Then
+											Dim cParentEntityDescriptor As CustomEntityDescriptor = Nothing
+											Dim cSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
+											cParentEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
+
+											If Not (cParentEntityDescriptor Is Nothing) Then
+												cSubEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(cParentEntityDescriptor)
+
+												If Not (cSubEntityManager Is Nothing) Then
+													Dim cSortCriteria As SortCriteria() = Nothing
+													Dim sParentEntityID As String = Convert.ToString(cParentEntityIndex.GetValue(cSubEntityItem))
+													Dim cFilterCriteria(0) As IFilterCriteria
+													' Any failure from here on is swallowed, including a
+													' malformed parent ID string or a rethrow from the
+													' field loop below. The parent columns then stay as
+													' they were.
+													Try
+
+														Dim gParentEntityID As New Guid(sParentEntityID)
+														' "ID" is resolved like any other alias; if no field
+														' matches, the criterion is Nothing.
+														cFilterCriteria(0) = FilterCriteria(cSubEntityManager, "ID", ComparisonFilterCriteria.Operation.EqualTo, New Guid(sParentEntityID))
+
+														Dim cParentEntity As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
+														cParentEntity = GetEntityList(cSubEntityManager, cSortCriteria, cFilterCriteria)
+
+														If Not (cParentEntity Is Nothing) Then
+															For Each cFieldDescriptor As CustomEntityFieldDescriptor In cSubEntityManager.GetCustomEntityFieldDescriptors()
+																cParentEntity.FieldDescriptors.Add(cFieldDescriptor)
+															Next
+
+															For Each cParentSubEntityItem As CustomSubEntityGallanex In cParentEntity
+																Dim gParentItemID As Guid = cParentSubEntityItem.ID
+																' Guid.ToString gives the lowercase hyphenated form.
+																' A stored parent ID in another format, such as
+																' braces or upper case, matches no item and nothing
+																' is copied.
+																If gParentItemID.ToString = sParentEntityID Then
+																	For Each cParentEntityFieldDesriptor As CustomEntityFieldDescriptor In cParentEntity.FieldDescriptors
+																		Try
+																			' Parent columns use GetColumnNameFromDescriptor,
+																			' not the SQL-view naming used for the item's own
+																			' fields. They are written only when the column
+																			' exists and the value is not Nothing.
+																			sColName = GetColumnNameFromDescriptor(cParentEntityFieldDesriptor)
+																			If Not (cRow.Table.Columns(sColName) Is Nothing) Then
+																				If Not (cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem) Is Nothing) Then
+																					Select Case cParentEntityFieldDesriptor.ACTFieldType
+																						Case FieldDataType.RichText
+																							cRow(sColName) = RTF.ConvertRTFtoTXT(CType(cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem), String), RTFBox)
+																						Case Else
+																							cRow(sColName) = cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem)
+																					End Select
+																				End If
+																			End If
+
+																		Catch ex As Exception
+																			Throw
+																		End Try
+																	Next
+																End If
+															Next
+														End If
+													Catch ex As Exception
+
+													End Try
+
+												End If
+											End If
+										End If
+									End If
+
+								End If
+
 							Case Else
 
 								If ContactList IsNot Nothing Then
-									' Contact-driven columns, including the parent-record columns
-									' under TBL_CUSTOM, are filled only inside this loop. An item
-									' with no linked contacts leaves them untouched, and with
-									' several contacts the same parent lookup runs once per
-									' contact.
+									' Contact-driven columns are filled only inside this loop. An
+									' item with no linked contacts leaves them untouched.
 									For Each c As Contact In ContactList
 
 										Select Case cColumn.Tag
@@ -303,93 +387,6 @@ Partial Public Class CustomSubEntity
 														End Try
 													End If
 												End If
-											Case ACTData.ACTTableName.TBL_CUSTOM.ToString
-												Dim cParentEntityIndex As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityID", cEntityManager)
-												Dim cParentEntityNameDesc As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityName", cEntityManager)
-
-												' The parent lookup needs both the ParentEntityID
-												' and ParentEntityName fields on this entity.
-												' Records whose parent name equals this entity's own
-												' name are skipped.
-												If Not (cParentEntityIndex Is Nothing) And Not (cParentEntityNameDesc Is Nothing) Then
-
-													Dim sParentEntityName As String = CType(cParentEntityNameDesc.GetValue(cSubEntityItem), String)
-
-													If Not (sParentEntityName Is Nothing) Then
-														If Not (cEntityManager.ManagedEntity.Name = sParentEntityName) Then
-															Dim cParentEntityDescriptor As CustomEntityDescriptor = Nothing
-															Dim cSubEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = Nothing
-															cParentEntityDescriptor = GetCustomEntityDescriptor(HostFramework, sParentEntityName)
-
-															If Not (cParentEntityDescriptor Is Nothing) Then
-																cSubEntityManager = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(cParentEntityDescriptor)
-
-																If Not (cSubEntityManager Is Nothing) Then
-																	Dim cSortCriteria As SortCriteria() = Nothing
-																	Dim sParentEntityID As String = cParentEntityIndex.GetValue(cSubEntityItem).ToString
-																	Dim cFilterCriteria(0) As IFilterCriteria
-																	' Any failure from here on is swallowed, including a
-																	' malformed parent ID string or a rethrow from the
-																	' field loop below. The parent columns then stay as
-																	' they were.
-																	Try
-
-																		Dim gParentEntityID As New Guid(sParentEntityID)
-																		' "ID" is resolved like any other alias; if no field
-																		' matches, the criterion is Nothing.
-																		cFilterCriteria(0) = FilterCriteria(cSubEntityManager, "ID", ComparisonFilterCriteria.Operation.EqualTo, New Guid(sParentEntityID))
-
-																		Dim cParentEntity As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
-																		cParentEntity = GetEntityList(cSubEntityManager, cSortCriteria, cFilterCriteria)
-
-																		If Not (cParentEntity Is Nothing) Then
-																			For Each cFieldDescriptor As CustomEntityFieldDescriptor In cSubEntityManager.GetCustomEntityFieldDescriptors()
-																				cParentEntity.FieldDescriptors.Add(cFieldDescriptor)
-																			Next
-
-																			For Each cParentSubEntityItem As CustomSubEntityGallanex In cParentEntity
-																				Dim gParentItemID As Guid = cParentSubEntityItem.ID
-																				' Guid.ToString gives the lowercase hyphenated form.
-																				' A stored parent ID in another format, such as
-																				' braces or upper case, matches no item and nothing
-																				' is copied.
-																				If gParentItemID.ToString = sParentEntityID Then
-																					For Each cParentEntityFieldDesriptor As CustomEntityFieldDescriptor In cParentEntity.FieldDescriptors
-																						Try
-																							' Parent columns use GetColumnNameFromDescriptor,
-																							' not the SQL-view naming used for the item's own
-																							' fields. They are written only when the column
-																							' exists and the value is not Nothing.
-																							sColName = GetColumnNameFromDescriptor(cParentEntityFieldDesriptor)
-																							If Not (cRow.Table.Columns(sColName) Is Nothing) Then
-																								If Not (cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem) Is Nothing) Then
-																									Select Case cParentEntityFieldDesriptor.ACTFieldType
-																										Case FieldDataType.RichText
-																											cRow(sColName) = RTF.ConvertRTFtoTXT(CType(cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem), String), RTFBox)
-																										Case Else
-																											cRow(sColName) = cParentEntityFieldDesriptor.GetValue(cParentSubEntityItem)
-																									End Select
-																								End If
-																							End If
-
-																						Catch ex As Exception
-																							Throw
-																						End Try
-																					Next
-																				End If
-																			Next
-																		End If
-																	Catch ex As Exception
-
-																	End Try
-
-																End If
-															End If
-														End If
-													End If
-
-												End If
-
 											Case ACTData.ACTTableName.TBL_HISTORY.ToString
 											Case ACTData.ACTTableName.TBL_NOTE.ToString
 											Case ACTData.ACTTableName.TBL_OPPORTUNITY.ToString
@@ -418,10 +415,9 @@ Partial Public Class CustomSubEntity
 										cRow(sColName) = RTF.ConvertRTFtoTXT(CType(cDesc.GetValue(cSubEntityItem), String), RTFBox)
 									Case FieldDataType.Date
 									Case Else
-										' With late binding, an empty string, zero or False
-										' compares equal to Nothing, so such values are not
-										' written.
-										If Not (cDesc.GetValue(cSubEntityItem) = Nothing) Then
+										' An empty string is not written; zero, False or a
+										' default date are.
+										If Not (TypeOf cDesc.GetValue(cSubEntityItem) Is String AndAlso CStr(cDesc.GetValue(cSubEntityItem)) = String.Empty) Then
 											cRow(sColName) = cDesc.GetValue(cSubEntityItem)
 										End If
 								End Select
