@@ -54,29 +54,29 @@ Public Class EditorSelectAddressFields
             ' SelectedItem is Nothing until a field is picked, and VB compares Nothing as equal to
             ' an empty string. An unpicked combo therefore emits an empty destination variable.
             If Not cboFieldsAddr1.SelectedItem = String.Empty Then
-                ' The display name goes between quotes as it is. A name containing a double quote
-                ' would end the literal early in the script.
-                nCode = nCode & "Dim dAddress As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & cboFieldsAddr1.SelectedItem & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
+                ' The display name goes between quotes with any double quote doubled, so the
+                ' literal stays whole in the script.
+                nCode = nCode & "Dim dAddress As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & CStr(cboFieldsAddr1.SelectedItem).Replace(Chr(34), Chr(34) & Chr(34)) & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
             Else
                 nCode = nCode & "Dim dAddress As String = " & Chr(34) & Chr(34) & vbCr
             End If
             If Not cboFieldsCity.SelectedItem = String.Empty Then
-                nCode = nCode & "Dim dCity As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & cboFieldsCity.SelectedItem & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
+                nCode = nCode & "Dim dCity As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & CStr(cboFieldsCity.SelectedItem).Replace(Chr(34), Chr(34) & Chr(34)) & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
             Else
                 nCode = nCode & "Dim dCity As String = " & Chr(34) & Chr(34) & vbCr
             End If
             If Not cboFieldsState.SelectedItem = String.Empty Then
-                nCode = nCode & "Dim dState As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & cboFieldsState.SelectedItem & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
+                nCode = nCode & "Dim dState As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & CStr(cboFieldsState.SelectedItem).Replace(Chr(34), Chr(34) & Chr(34)) & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
             Else
                 nCode = nCode & "Dim dState As String = " & Chr(34) & Chr(34) & vbCr
             End If
             If Not cboFieldsZip.SelectedItem = String.Empty Then
-                nCode = nCode & "Dim dPostal As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & cboFieldsZip.SelectedItem & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
+                nCode = nCode & "Dim dPostal As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & CStr(cboFieldsZip.SelectedItem).Replace(Chr(34), Chr(34) & Chr(34)) & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
             Else
                 nCode = nCode & "Dim dPostal As String = " & Chr(34) & Chr(34) & vbCr
             End If
             If Not cboFieldsCountry.SelectedItem = String.Empty Then
-                nCode = nCode & "Dim dCountry As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & cboFieldsCountry.SelectedItem & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
+                nCode = nCode & "Dim dCountry As String = CustomSubEntity.GetFieldDescriptorByANYString(" & Chr(34) & CStr(cboFieldsCountry.SelectedItem).Replace(Chr(34), Chr(34) & Chr(34)) & "" & Chr(34) & ", EntityForm.GetEntityManager()).GetValue(EntityForm.GetEntityItem())" & vbCr
             Else
                 nCode = nCode & "Dim dCountry As String = " & Chr(34) & Chr(34) & vbCr
             End If
