@@ -50,15 +50,15 @@ Partial Public Class GeoCode
             If PostalCode Is Nothing Then PostalCode = String.Empty
             If Country Is Nothing Then Country = String.Empty
 
-            ' Spaces become "+" and "#" becomes "%23" so the value survives in a query string;
-            ' no other character is escaped. The street is followed by two commas. Example: "1
+            ' Each field is percent-escaped so the value survives in a query string, with
+            ' spaces written as "+". The street is followed by two commas. Example: "1
             ' High St #4", "Leeds", "", "AB1 2CD", "UK" gives
             ' "1+High+St+%234,,Leeds,,AB1+2CD,UK".
-            Return Street.Replace(" ", "+").Replace("#", "%23") & ",," &
-                   City.Replace(" ", "+").Replace("#", "%23") & "," &
-                   State.Replace(" ", "+").Replace("#", "%23") & "," &
-                   PostalCode.Replace(" ", "+").Replace("#", "%23") & "," &
-                   Country.Replace(" ", "+").Replace("#", "%23")
+            Return EncodeAddressPart(Street) & ",," &
+                   EncodeAddressPart(City) & "," &
+                   EncodeAddressPart(State) & "," &
+                   EncodeAddressPart(PostalCode) & "," &
+                   EncodeAddressPart(Country)
         Catch ex As Exception
             Call Gallanex.Common.Utilities.LogError.Write(ex, "GetContactAddress")
         End Try
@@ -91,15 +91,19 @@ Partial Public Class GeoCode
             If PostalCode Is Nothing Then PostalCode = String.Empty
             If Country Is Nothing Then Country = String.Empty
 
-            Return Street.Replace(" ", "+").Replace("#", "%23") & ",," &
-                   City.Replace(" ", "+").Replace("#", "%23") & "," &
-                   State.Replace(" ", "+").Replace("#", "%23") & "," &
-                   PostalCode.Replace(" ", "+").Replace("#", "%23") & "," &
-                   Country.Replace(" ", "+").Replace("#", "%23")
+            Return EncodeAddressPart(Street) & ",," &
+                   EncodeAddressPart(City) & "," &
+                   EncodeAddressPart(State) & "," &
+                   EncodeAddressPart(PostalCode) & "," &
+                   EncodeAddressPart(Country)
         Catch ex As Exception
             Call Gallanex.Common.Utilities.LogError.Write(ex, "GetContactAddress")
         End Try
         Return String.Empty
+    End Function
+
+    Private Shared Function EncodeAddressPart(Part As String) As String
+        Return System.Uri.EscapeDataString(Part).Replace("%20", "+")
     End Function
 
     ''' <summary>
@@ -140,11 +144,11 @@ Partial Public Class GeoCode
             If PostalCode Is Nothing Then PostalCode = String.Empty
             If Country Is Nothing Then Country = String.Empty
 
-            Return Street.Replace(" ", "+").Replace("#", "%23") & ",," &
-                   City.Replace(" ", "+").Replace("#", "%23") & "," &
-                   State.Replace(" ", "+").Replace("#", "%23") & "," &
-                   PostalCode.Replace(" ", "+").Replace("#", "%23") & "," &
-                   Country.Replace(" ", "+").Replace("#", "%23")
+            Return EncodeAddressPart(Street) & ",," &
+                   EncodeAddressPart(City) & "," &
+                   EncodeAddressPart(State) & "," &
+                   EncodeAddressPart(PostalCode) & "," &
+                   EncodeAddressPart(Country)
         Catch ex As Exception
             Call Gallanex.Common.Utilities.LogError.Write(ex, "GetCompanyAddress")
         End Try
@@ -176,11 +180,11 @@ Partial Public Class GeoCode
             If PostalCode Is Nothing Then PostalCode = String.Empty
             If Country Is Nothing Then Country = String.Empty
 
-            Return Street.Replace(" ", "+").Replace("#", "%23") & ",," &
-        City.Replace(" ", "+").Replace("#", "%23") & "," &
-        State.Replace(" ", "+").Replace("#", "%23") & "," &
-        PostalCode.Replace(" ", "+").Replace("#", "%23") & "," &
-        Country.Replace(" ", "+").Replace("#", "%23")
+            Return EncodeAddressPart(Street) & ",," &
+        EncodeAddressPart(City) & "," &
+        EncodeAddressPart(State) & "," &
+        EncodeAddressPart(PostalCode) & "," &
+        EncodeAddressPart(Country)
         Catch ex As Exception
             Call Gallanex.Common.Utilities.LogError.Write(ex, "GetCompanyAddress")
         End Try
@@ -252,6 +256,7 @@ Partial Public Class GeoCode
                     Dim strmRdr As New IO.StreamReader(Finename)
                     Dim DataLine As String
                     Dim fldStrings() As String
+                    Try
                     Do
                         ' There is no per-line Try here, so a line with fewer than three
                         ' fields throws out of the method and the whole file fails to load.
@@ -264,8 +269,10 @@ Partial Public Class GeoCode
                         NewRow(2) = CType(fldStrings(2), String)
                         NewTable.Rows.Add(NewRow)
                     Loop
+                    Finally
                     strmRdr.Close()
                     strmRdr.Dispose()
+                    End Try
                 End If
             Else
                 NewTable.Columns.Add("PostCode", GetType(String))
@@ -407,6 +414,7 @@ Partial Public Class GeoCode
                             End Try
                             Return WasChanged
                         Catch ex As Exception
+                            Call Gallanex.Common.Utilities.LogError.Write(ex, "UpdateCompanygeocode")
                         End Try
                     Else
                         ' No row matched, so all three fields are zeroed. Returning False
@@ -557,8 +565,8 @@ Partial Public Class GeoCode
             If doc.SelectNodes("/GeocodeResponse/status")(0).InnerText = "OK" Then
                 ' Only the first result is used when the address matches several places.
                 Dim objGoogleGeoResponse As GoogleGeoResponse = New GoogleGeoResponse(doc.SelectNodes("/GeocodeResponse/status")(0).InnerText,
-                                                                                      CDec(Convert.ToDouble(doc.SelectNodes("/GeocodeResponse/result/geometry/location/lat")(0).InnerText)),
-                                                                                      CDec(Convert.ToDouble(doc.SelectNodes("/GeocodeResponse/result/geometry/location/lng")(0).InnerText)),
+                                                                                      CDec(Convert.ToDouble(doc.SelectNodes("/GeocodeResponse/result/geometry/location/lat")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture)),
+                                                                                      CDec(Convert.ToDouble(doc.SelectNodes("/GeocodeResponse/result/geometry/location/lng")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture)),
                                                                                       doc.SelectNodes("/GeocodeResponse/result/formatted_address")(0).InnerText)
 
                 ' A failed time zone call is swallowed so a good position is still returned,
@@ -568,12 +576,12 @@ Partial Public Class GeoCode
                     ' The timestamp is the current time in whole Unix seconds. The service
                     ' uses it to decide daylight saving, which raw_offset below does not
                     ' include.
-                    Dim UTCAddress As String = "https://maps.googleapis.com/maps/api/timezone/xml?location=" & objGoogleGeoResponse.Latitude.ToString & "," & objGoogleGeoResponse.Longitude.ToString & "&timestamp=" & ToTimestamp(Date.Now).ToString & "&key=" & GooglaAPIKey
+                    Dim UTCAddress As String = "https://maps.googleapis.com/maps/api/timezone/xml?location=" & objGoogleGeoResponse.Latitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & objGoogleGeoResponse.Longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "&timestamp=" & ToTimestamp(Date.Now).ToString & "&key=" & GooglaAPIKey
                     doc1.Load(UTCAddress)
                     If doc1.SelectNodes("/TimeZoneResponse/status")(0).InnerText = "OK" Then
                         ' raw_offset is in seconds, so dividing by 3600 gives hours: -18000
                         ' gives -5 and 19800 gives 5.5.
-                        objGoogleGeoResponse.UTC = CDec((Convert.ToDouble(doc1.SelectNodes("/TimeZoneResponse/raw_offset")(0).InnerText) / 60.0) / 60)
+                        objGoogleGeoResponse.UTC = CDec((Convert.ToDouble(doc1.SelectNodes("/TimeZoneResponse/raw_offset")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture) / 60.0) / 60)
                     End If
                 Catch ex As Exception
                     Dim RetBack As String = ""
@@ -632,10 +640,10 @@ Partial Public Class GeoCode
     Public Shared Function GeocodeAddFields(HostFramework As ActFramework, contactList As ContactList, PostalCodeFileCulture As String) As Boolean
         Try
             Dim Changes As Boolean = False
-            ' The next line overwrites this result, so the prompt below depends on the company
-            ' fields alone, whatever the contact check returned.
+            ' Both checks count, so the prompt below appears when either the contact or the
+            ' company fields are missing.
             Changes = ACTData.IsGeocodingFieldsInstalledContact(HostFramework, False)
-            Changes = ACTData.IsGeocodingFieldsInstalledCompany(HostFramework, False)
+            Changes = Changes And ACTData.IsGeocodingFieldsInstalledCompany(HostFramework, False)
             If Changes = False Then
                 ' The default answer is No. Geocoding still runs when the user declines, and
                 ' GeocodeUpdateALL then returns False unless the contact fields already exist.
@@ -675,6 +683,7 @@ Partial Public Class GeoCode
                 ' paint and receive the Escape key while the work runs on the calling thread.
                 ofrmProgressBarDual.TopMost = True
                 ofrmProgressBarDual.Show()
+                Try
                 ofrmProgressBarDual.Invalidate()
                 Application.DoEvents()
                 Dim LongFieldDescriptor As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY("Longitude", HostFramework)
@@ -733,6 +742,9 @@ Partial Public Class GeoCode
                         Return False
                     End If
                 End If
+                Finally
+                    If ofrmProgressBarDual IsNot Nothing Then ofrmProgressBarDual.Close()
+                End Try
             End If
 
         Catch ex As Exception

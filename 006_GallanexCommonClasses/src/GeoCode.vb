@@ -45,7 +45,7 @@ Public Class GeoCode
             ' Spaces become '+' and '#' becomes "%23", so a suite number like "#4" is not cut
             ' off as a URL fragment. For example, "1 Main St #4" starts the result as
             ' "1+Main+St+%234,,".
-            Return LI1.Replace(" ", "+").Replace("#", "%23") & ",," & CI1.Replace(" ", "+").Replace("#", "%23") & "," & ST1.Replace(" ", "+").Replace("#", "%23") & "," & PC1.Replace(" ", "+").Replace("#", "%23") & "," & CO1.Replace(" ", "+").Replace("#", "%23")
+            Return System.Uri.EscapeDataString(LI1).Replace("%20", "+") & ",," & System.Uri.EscapeDataString(CI1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(ST1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(PC1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(CO1).Replace("%20", "+")
 
         Catch ex As Exception
             LogError.Write(ex, "GetContactAddress")
@@ -73,7 +73,7 @@ Public Class GeoCode
             If PC1 Is Nothing Then PC1 = String.Empty
             If CO1 Is Nothing Then CO1 = String.Empty
 
-            Return LI1.Replace(" ", "+").Replace("#", "%23") & ",," & CI1.Replace(" ", "+").Replace("#", "%23") & "," & ST1.Replace(" ", "+").Replace("#", "%23") & "," & PC1.Replace(" ", "+").Replace("#", "%23") & "," & CO1.Replace(" ", "+").Replace("#", "%23")
+            Return System.Uri.EscapeDataString(LI1).Replace("%20", "+") & ",," & System.Uri.EscapeDataString(CI1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(ST1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(PC1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(CO1).Replace("%20", "+")
         Catch ex As Exception
             LogError.Write(ex, "GetContactAddress")
         End Try
@@ -112,7 +112,7 @@ Public Class GeoCode
             If PC1 Is Nothing Then PC1 = String.Empty
             If CO1 Is Nothing Then CO1 = String.Empty
 
-            Return LI1.Replace(" ", "+").Replace("#", "%23") & ",," & CI1.Replace(" ", "+").Replace("#", "%23") & "," & ST1.Replace(" ", "+").Replace("#", "%23") & "," & PC1.Replace(" ", "+").Replace("#", "%23") & "," & CO1.Replace(" ", "+").Replace("#", "%23")
+            Return System.Uri.EscapeDataString(LI1).Replace("%20", "+") & ",," & System.Uri.EscapeDataString(CI1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(ST1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(PC1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(CO1).Replace("%20", "+")
 
         Catch ex As Exception
             LogError.Write(ex, "GetCompanyAddress")
@@ -139,7 +139,7 @@ Public Class GeoCode
             If PC1 Is Nothing Then PC1 = String.Empty
             If CO1 Is Nothing Then CO1 = String.Empty
 
-            Return LI1.Replace(" ", "+").Replace("#", "%23") & ",," & CI1.Replace(" ", "+").Replace("#", "%23") & "," & ST1.Replace(" ", "+").Replace("#", "%23") & "," & PC1.Replace(" ", "+").Replace("#", "%23") & "," & CO1.Replace(" ", "+").Replace("#", "%23")
+            Return System.Uri.EscapeDataString(LI1).Replace("%20", "+") & ",," & System.Uri.EscapeDataString(CI1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(ST1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(PC1).Replace("%20", "+") & "," & System.Uri.EscapeDataString(CO1).Replace("%20", "+")
 
         Catch ex As Exception
             LogError.Write(ex, "GetCompanyAddress")
@@ -214,6 +214,7 @@ Public Class GeoCode
                     tblPostcodes.Columns.Add("Longitude", GetType(String))
                     Dim oStreamReader As StreamReader = New StreamReader(PostCodeFile)
                     'Iterate through the lines of the zip code file
+                    Try
                     Do
                         Dim strLine As String
                         strLine = CStr(oStreamReader.ReadLine)
@@ -229,8 +230,10 @@ Public Class GeoCode
                         dr.Item(2) = LatLongArray(2)
                         tblPostcodes.Rows.Add(dr)
                     Loop
+                    Finally
                     oStreamReader.Close()
                     oStreamReader.Dispose()
+                    End Try
                 End If
             Else
                 ' A missing file still yields the nine-column schema with no rows, so lookups
@@ -361,8 +364,8 @@ Public Class GeoCode
 
                             Return intChanges
 
-                        Catch
-                            ' should never get here
+                        Catch ex As Exception
+                            LogError.Write(ex, "UpdateContactgeocode")
                         End Try
                     Else
                         ' When nothing matches, the coordinates are set to zero but False is
@@ -483,8 +486,8 @@ Public Class GeoCode
                             ' Returns True on any match, even when no value changed, so the
                             ' caller updates every matched contact.
                             Return True
-                        Catch
-                            ' should never get here
+                        Catch ex As Exception
+                            LogError.Write(ex, "UpdateContactgeocode")
                         End Try
                     Else
                         ' When nothing matches, every descriptor that is present is zeroed.
@@ -520,13 +523,13 @@ Public Class GeoCode
         Try
             Dim xd As XmlDocument = New XmlDocument
             ' addr is placed into the URL as given. GetContactAddress and GetCompanyAddress
-            ' replace only spaces and '#'.
+            ' percent-escape each field.
             xd.Load("https://maps.googleapis.com/maps/api/geocode/xml?address=" + addr + "&key=" + GooglaAPIKey)
             If xd.SelectNodes("/GeocodeResponse/status")(0).InnerText = "OK" Then
                 Dim gcr As GoogleGeoResponse = New GoogleGeoResponse(
                     xd.SelectNodes("/GeocodeResponse/status")(0).InnerText,
-                    Convert.ToDouble(xd.SelectNodes("/GeocodeResponse/result/geometry/location/lat")(0).InnerText),
-                    Convert.ToDouble(xd.SelectNodes("/GeocodeResponse/result/geometry/location/lng")(0).InnerText),
+                    Convert.ToDouble(xd.SelectNodes("/GeocodeResponse/result/geometry/location/lat")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture),
+                    Convert.ToDouble(xd.SelectNodes("/GeocodeResponse/result/geometry/location/lng")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture),
                     xd.SelectNodes("/GeocodeResponse/result/formatted_address")(0).InnerText
                 )
                 ' A Time Zone failure is swallowed, which leaves UTC at 0 while latitude and
@@ -535,12 +538,12 @@ Public Class GeoCode
                     Dim xx As XmlDocument = New XmlDocument
                     ' The current time is sent as the timestamp parameter, which the Time Zone
                     ' API requires.
-                    Dim xq As String = "https://maps.googleapis.com/maps/api/timezone/xml?location=" & gcr.Latitude.ToString & "," & gcr.Longitude.ToString & "&timestamp=" & ToTimestamp(Date.Now).ToString & "&key=" + GooglaAPIKey
+                    Dim xq As String = "https://maps.googleapis.com/maps/api/timezone/xml?location=" & gcr.Latitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & gcr.Longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "&timestamp=" & ToTimestamp(Date.Now).ToString & "&key=" + GooglaAPIKey
                     xx.Load(xq)
                     If xx.SelectNodes("/TimeZoneResponse/status")(0).InnerText = "OK" Then
                         ' raw_offset is in seconds and leaves out daylight saving. Dividing by
                         ' 3600 gives hours, so -18000 becomes -5.
-                        gcr.UTC = Convert.ToDouble(xx.SelectNodes("/TimeZoneResponse/raw_offset")(0).InnerText) / 60 / 60
+                        gcr.UTC = Convert.ToDouble(xx.SelectNodes("/TimeZoneResponse/raw_offset")(0).InnerText, System.Globalization.CultureInfo.InvariantCulture) / 60 / 60
                     End If
                 Catch ex As Exception
                     Dim xxx As String = ""
@@ -648,6 +651,7 @@ Public Class GeoCode
                 oProgressBarDual.ProgressBar1.Value = 0
                 oProgressBarDual.TopMost = True
                 oProgressBarDual.Show()
+                Try
                 oProgressBarDual.Invalidate()
                 Windows.Forms.Application.DoEvents()
 
@@ -712,6 +716,9 @@ Public Class GeoCode
                         Return False
                     End If
                 End If
+                Finally
+                    If oProgressBarDual IsNot Nothing Then oProgressBarDual.Close()
+                End Try
             End If
         Catch ex As Exception
             LogError.Write(ex, "btnGeocodeUpdateALL_Click")

@@ -55,6 +55,7 @@ Partial Public Class GeoCode
                 oProgressBarDual.ProgressBar1.Value = 0
                 oProgressBarDual.TopMost = True
                 oProgressBarDual.Show()
+                Try
                 oProgressBarDual.Invalidate()
                 Windows.Forms.Application.DoEvents()
 
@@ -119,6 +120,9 @@ Partial Public Class GeoCode
                         Return False
                     End If
                 End If
+                Finally
+                    If oProgressBarDual IsNot Nothing Then oProgressBarDual.Close()
+                End Try
             End If
         Catch ex As Exception
             LogError.Write(ex, "btnGeocodeUpdateALL_Click")
@@ -302,8 +306,8 @@ Partial Public Class GeoCode
                             ' Returns True on any match, even when no value changed, so the
                             ' caller updates every matched contact.
                             Return True
-                        Catch
-                            ' should never get here
+                        Catch ex As Exception
+                            LogError.Write(ex, "UpdateContactgeocode")
                         End Try
                     Else
                         ' When nothing matches, every descriptor that is present is zeroed.

@@ -46,7 +46,7 @@ Partial Public Class GeoCode
                     tblPostCodes.Columns.Add("Longitude", GetType(String))
 
                     Dim sr As New StreamReader(PostCodeFullName)
-
+                    Try
                     Do
                         TextLine = sr.ReadLine
 
@@ -68,9 +68,10 @@ Partial Public Class GeoCode
                         tblPostCodes.Rows.Add(NewDetailRow)
 
                     Loop
-
+                    Finally
                     sr.Close()
                     sr.Dispose()
+                    End Try
 
                 Else
 
@@ -81,7 +82,7 @@ Partial Public Class GeoCode
                     tblPostCodes.Columns.Add("Longitude", GetType(String))
 
                     Dim sr As New StreamReader(PostCodeFullName)
-
+                    Try
                     Do
                         TextLine = sr.ReadLine
 
@@ -97,9 +98,10 @@ Partial Public Class GeoCode
                         tblPostCodes.Rows.Add(NewDetailRow)
 
                     Loop
-
+                    Finally
                     sr.Close()
                     sr.Dispose()
+                    End Try
 
                 End If
             Else
@@ -190,7 +192,7 @@ Partial Public Class GeoCode
                 End If
 
                 If iResultCount > 0 Then
-                    ' Any failure here, such as a latitude that is not a number, is swallowed and
+                    ' Any failure here, such as a latitude that is not a number, is logged and
                     ' the method returns False.
                     Try
                         FieldUpdated = False
@@ -226,6 +228,7 @@ Partial Public Class GeoCode
                         Return FieldUpdated
 
                     Catch ex As Exception
+                        Gallanex.Common.Utilities.LogError.Write(ex, "UpdateContactgeocode")
                     End Try
                 Else
 
