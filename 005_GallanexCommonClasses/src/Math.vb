@@ -485,33 +485,33 @@ Public Class Math
                 Dim lblnDoNotPerform As Boolean = False
                 Dim strOverRideField As String = cRow("OverRideField").ToString
                 Dim strOverRideFieldAlias As String = String.Empty
-                If Not strOverRideField Is Nothing Then
+                If Not String.IsNullOrEmpty(strOverRideField) Then
                     strOverRideFieldAlias = strOverRideField.Substring(strOverRideField.IndexOf("[") + 1, strOverRideField.IndexOf("]") - strOverRideField.IndexOf("[") - 1)
                 End If
                 If Not strOverRideFieldAlias Is String.Empty Then
 
                     If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
-                        If Not CurrentOpportunity Is Nothing Then
+                        If Not CurrentContact Is Nothing Then
 
                             Dim oOverRidefield As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(strOverRideFieldAlias, HostFramework)
                             If Not oOverRidefield Is Nothing Then
-                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentOpportunity))
+                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentContact))
                             End If
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_COMPANY Then
-                        If Not CurrentOpportunity Is Nothing Then
+                        If Not CurrentCompany Is Nothing Then
 
                             Dim oOverRidefield As Act.Framework.Companies.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(strOverRideFieldAlias, HostFramework)
                             If Not oOverRidefield Is Nothing Then
-                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentOpportunity))
+                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentCompany))
                             End If
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_GROUP Then
-                        If Not CurrentOpportunity Is Nothing Then
+                        If Not CurrentGroup Is Nothing Then
 
                             Dim oOverRidefield As Act.Framework.Groups.GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(strOverRideFieldAlias, HostFramework)
                             If Not oOverRidefield Is Nothing Then
-                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentOpportunity))
+                                lblnDoNotPerform = CBool(oOverRidefield.GetValue(CurrentGroup))
                             End If
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_OPPORTUNITY Then
@@ -569,6 +569,7 @@ Public Class Math
 
                     Try
                         'Set Result Field
+                        Dim strResultFieldAliasSaved As String = strResultFieldAlias
                         If strResultFieldAlias <> "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 oContactField = Contacts.GetContactFieldDescriptorByANY(strResultFieldAlias, HostFramework)
@@ -598,6 +599,7 @@ Public Class Math
 
                             End If
                         End If
+                        strResultFieldAlias = strResultFieldAliasSaved
                         'Set Value
                         Dim lstrValue As Object = Nothing
 
@@ -902,7 +904,13 @@ Public Class Math
                                             If oOpportunityFieldDescriptor.Alias.ToString.ToUpper = "STAGE" Then
                                                 Dim sm As New Act.Framework.Opportunities.StageManager(HostFramework)
                                                 Dim myStages = sm.GetStages(lstrValue)
-                                                CurrentOpportunity.Stage = myStages(0)
+                                                For Each oStage As Object In myStages
+                                                    CurrentOpportunity.Stage = oStage
+                                                    Exit For
+                                                Next
+                                                If Not CurrentOpportunity.IsNew Then
+                                                    CurrentOpportunity.Update()
+                                                End If
                                             Else
                                                 If TypeOf lstrValue Is DateTime Then
                                                     Try
@@ -1074,6 +1082,7 @@ Public Class Math
                                                     CustomSubEntity.GetFieldDescriptorByANYString(strResultFieldAlias, EntityManager).SetValue(EntityRecord, lstrValue)
                                                 End Try
                                             End If
+                                            EntityRecord.Update()
 
                                         Case Else
                                             Try
@@ -1174,7 +1183,7 @@ Public Class Math
                                 End If
                             Case ACTData.ACTTableName.TBL_CUSTOM
                                 Dim lSortCriteria(0) As Act.Shared.Collections.SortCriteria
-                                lSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_CONTACT.FULLNAME", True), System.ComponentModel.ListSortDirection.Ascending)
+                                lSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.FULLNAME", True), System.ComponentModel.ListSortDirection.Ascending)
                                 Dim oSubEntity As CustomSubEntityGallanex = EntityRecord
                                 Dim lOpportunites As Act.Framework.Contacts.ContactList = oSubEntity.GetContacts(lSortCriteria)
                                 If Not lOpportunites Is Nothing Then
@@ -1197,7 +1206,7 @@ Public Class Math
                                     Or oContactFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                     Or oContactFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time _
                                     Or oContactFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.DateAndTime Then
-                                lstrValue = "#" + oContactFieldDescriptor.GetValue(CurrentContact).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oContactFieldDescriptor.GetValue(CurrentContact)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             ElseIf oContactFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Boolean Then
                                 lstrValue = oContactFieldDescriptor.GetValue(CurrentContact).ToString.ToLower
                             Else
@@ -1290,9 +1299,9 @@ Public Class Math
                                     Or oCompanyFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                     Or oCompanyFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time _
                                     Or oCompanyFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.DateAndTime Then
-                                lstrValue = "#" + oCompanyFieldDescriptor.GetValue(CurrentCompany).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oCompanyFieldDescriptor.GetValue(CurrentCompany)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             ElseIf oCompanyFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Boolean Then
-                                lstrValue = oCompanyFieldDescriptor.GetValue(CurrentCompany).ToString
+                                lstrValue = oCompanyFieldDescriptor.GetValue(CurrentCompany).ToString.ToLower
 
                             Else
                                 lstrValue = ToCodeStringLiteral(oCompanyFieldDescriptor.GetValue(CurrentCompany).ToString, lang)
@@ -1380,9 +1389,9 @@ Public Class Math
                                     Or oGroupFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                     Or oGroupFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time _
                                     Or oGroupFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.DateAndTime Then
-                                lstrValue = "#" + oGroupFieldDescriptor.GetValue(CurrentGroup).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oGroupFieldDescriptor.GetValue(CurrentGroup)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             ElseIf oGroupFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Boolean Then
-                                lstrValue = oGroupFieldDescriptor.GetValue(CurrentGroup).ToString
+                                lstrValue = oGroupFieldDescriptor.GetValue(CurrentGroup).ToString.ToLower
                             Else
                                 lstrValue = ToCodeStringLiteral(oGroupFieldDescriptor.GetValue(CurrentGroup).ToString, lang)
                             End If
@@ -1491,9 +1500,9 @@ Public Class Math
                                     Or oOpportunityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                     Or oOpportunityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time _
                                     Or oOpportunityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.DateAndTime Then
-                                lstrValue = "#" + oOpportunityFieldDescriptor.GetValue(CurrentOpportunity).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oOpportunityFieldDescriptor.GetValue(CurrentOpportunity)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             ElseIf oOpportunityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Boolean Then
-                                lstrValue = oOpportunityFieldDescriptor.GetValue(CurrentOpportunity).ToString
+                                lstrValue = oOpportunityFieldDescriptor.GetValue(CurrentOpportunity).ToString.ToLower
                             Else
                                 lstrValue = ToCodeStringLiteral(oOpportunityFieldDescriptor.GetValue(CurrentOpportunity).ToString, lang)
                             End If
@@ -1555,9 +1564,9 @@ Public Class Math
                             ElseIf oProductFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                 Or oProductFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time _
                                 Or oProductFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.SmartDate Then
-                                lstrValue = "#" + oProductFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oProductFieldDescriptor.GetValue(CurrentOpportunityProduct)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             ElseIf oProductFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Boolean Then
-                                lstrValue = oProductFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString
+                                lstrValue = oProductFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString.ToLower
                             Else
                                 lstrValue = ToCodeStringLiteral(oProductFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString, lang)
                             End If
@@ -1572,6 +1581,8 @@ Public Class Math
                             End Select
 
                         End If
+                    Else
+                        Return String.Empty
                     End If
                     If lstrValue = Nothing Or lstrValue = String.Empty Then
                         If oProductFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Number _
@@ -1602,13 +1613,18 @@ Public Class Math
                             Case "Type".ToUpper
                                 lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Type.Name.ToString)
                             Case "Details".ToUpper
-                                Dim oRichTextBox As New System.Windows.Forms.RichTextBox
-                                oRichTextBox.Rtf = CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Details
+                                Using oRichTextBox As New System.Windows.Forms.RichTextBox
+                                    oRichTextBox.Rtf = CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Details
 
-                                lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", oRichTextBox.Text)
+                                    lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", oRichTextBox.Text)
+                                End Using
+                            Case Else
+                                Return String.Empty
                         End Select
 
 
+                    Else
+                        Return String.Empty
                     End If
                 Else
                     'Do Custom Entity Stuff
@@ -1661,7 +1677,7 @@ Public Class Math
                                     Or oCustomEntityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Date _
                                     Or oCustomEntityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.SmartDate _
                                     Or oCustomEntityFieldDescriptor.ACTFieldType = Act.Framework.Database.FieldDataType.Time Then
-                                lstrValue = "#" + oCustomEntityFieldDescriptor.GetValue(EntityRecord).ToString + "#"
+                                lstrValue = "#" + Convert.ToDateTime(oCustomEntityFieldDescriptor.GetValue(EntityRecord)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) + "#"
                             Else
                                 lstrValue = ToCodeStringLiteral(oCustomEntityFieldDescriptor.GetValue(EntityRecord).ToString, lang)
                             End If

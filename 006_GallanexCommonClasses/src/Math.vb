@@ -560,46 +560,45 @@ Public Class Math
 
                 Dim ReadOverRide As String = String.Empty
                 ' OverRideField must hold a bracketed field name: "[Field]" gives "Field".
-                ' DBNull reads as an empty string. Text without both brackets gives a negative
-                ' length, so Substring throws and the row fails.
-                If OverRide IsNot Nothing Then ReadOverRide = OverRide.Substring(OverRide.IndexOf("[") + 1, OverRide.IndexOf("]") - OverRide.IndexOf("[") - 1)
+                ' DBNull reads as an empty string and means no override. Other text without
+                ' both brackets gives a negative length, so Substring throws and the row fails.
+                If Not String.IsNullOrEmpty(OverRide) Then ReadOverRide = OverRide.Substring(OverRide.IndexOf("[") + 1, OverRide.IndexOf("]") - OverRide.IndexOf("[") - 1)
 
                 If ReadOverRide IsNot String.Empty Then
 
-                    ' When the override field holds True, the whole row is skipped. For
-                    ' contacts, companies, groups and opportunities the flag is read only when
-                    ' an opportunity is passed. A name that finds no descriptor leaves the
-                    ' flag False, so the row runs.
+                    ' When the override field holds True, the whole row is skipped. The flag
+                    ' is read from the record of the host table. A name that finds no
+                    ' descriptor leaves the flag False, so the row runs.
                     If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
 
-                        If CurrentOpportunity IsNot Nothing Then
+                        If CurrentContact IsNot Nothing Then
 
                             Dim OverRideContactField As Act.Framework.Contacts.ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByANY(ReadOverRide, HostFramework)
 
                             If OverRideContactField IsNot Nothing Then
-                                boolredOverRide = OverRideContactField.GetValue(CurrentOpportunity)
+                                boolredOverRide = OverRideContactField.GetValue(CurrentContact)
                             End If
 
                         End If
 
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_COMPANY Then
 
-                        If CurrentOpportunity IsNot Nothing Then
+                        If CurrentCompany IsNot Nothing Then
 
                             Dim OverRideCompanyField As Act.Framework.Companies.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(ReadOverRide, HostFramework)
                             If OverRideCompanyField IsNot Nothing Then
-                                boolredOverRide = OverRideCompanyField.GetValue(CurrentOpportunity)
+                                boolredOverRide = OverRideCompanyField.GetValue(CurrentCompany)
                             End If
 
                         End If
 
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_GROUP Then
 
-                        If CurrentOpportunity IsNot Nothing Then
+                        If CurrentGroup IsNot Nothing Then
 
                             Dim OverRideGroupField As Act.Framework.Groups.GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(ReadOverRide, HostFramework)
                             If OverRideGroupField IsNot Nothing Then
-                                boolredOverRide = OverRideGroupField.GetValue(CurrentOpportunity)
+                                boolredOverRide = OverRideGroupField.GetValue(CurrentGroup)
                             End If
 
                         End If
@@ -667,10 +666,10 @@ Public Class Math
 
                     Try
 
-                        ' The descriptor is resolved first and ResultField is then cleared, so
-                        ' only the literal "(none)" still blocks the write at the later check.
-                        ' The activity table clears the name without a descriptor and has no
-                        ' write branch.
+                        ' The descriptor is resolved first; the name is kept for the fallback
+                        ' lookups when a write fails, and only the literal "(none)" blocks the
+                        ' write at the later check. The activity table has no write branch.
+                        Dim ResultFieldSaved As String = ResultField
                         If ResultField <> "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 ResultFieldContact = Contacts.GetContactFieldDescriptorByANY(ResultField, HostFramework)
@@ -705,6 +704,7 @@ Public Class Math
                             End If
 
                         End If
+                        ResultField = ResultFieldSaved
 
                         Dim strResults As Object = Nothing
                         ' An empty expression, from a blank Formula or an unresolved field,
@@ -1006,13 +1006,17 @@ Public Class Math
                                             Case FieldDataType.Text, FieldDataType.String, FieldDataType.Memo, FieldDataType.MemoEx, FieldDataType.UniqueIdentifier, FieldDataType.LongString
                                                 ' The stage field is set by name. The result is
                                                 ' passed to GetStages, and the first stage returned
-                                                ' is assigned to Stage. The result must name an
-                                                ' existing stage, since an empty array makes
-                                                ' Stages(0) throw. This branch does not call Update.
+                                                ' is assigned to Stage and saved. A result that
+                                                ' names no stage leaves the stage unchanged.
                                                 If ResultFieldOpportunity.Alias.ToString.ToUpper = "STAGE" Then
                                                     Dim Stage As Act.Framework.Opportunities.StageManager = New Act.Framework.Opportunities.StageManager(HostFramework)
                                                     Dim Stages As Act.Framework.Opportunities.Stage() = Stage.GetStages(strResults)
-                                                    CurrentOpportunity.Stage = Stages(0)
+                                                    If Stages IsNot Nothing AndAlso Stages.Length > 0 Then
+                                                        CurrentOpportunity.Stage = Stages(0)
+                                                        If Not CType(CurrentOpportunity, Act.Framework.MutableEntities.MutableEntity).IsNew Then
+                                                            CurrentOpportunity.Update()
+                                                        End If
+                                                    End If
 
                                                 Else
 
@@ -1214,7 +1218,7 @@ Public Class Math
                                                         End Try
 
                                                     End If
-
+                                                    CType(EntityRecord, Act.Framework.MutableEntities.MutableEntity).Update()
 
                                                 Case Else
                                                     Try
@@ -1351,7 +1355,7 @@ Public Class Math
                         ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
 
                             Dim sortC As SortCriteria() = New SortCriteria(0) {}
-                            sortC(0) = New SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_CONTACT.FULLNAME", True), ListSortDirection.Ascending)
+                            sortC(0) = New SortCriteria(HostFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.FULLNAME", True), ListSortDirection.Ascending)
 
                             Dim rTHis As CustomSubEntityGallanex = CType(EntityRecord, CustomSubEntityGallanex)
 
@@ -1802,6 +1806,8 @@ Public Class Math
                             End Select
 
                         End If
+                    Else
+                        Return String.Empty
                     End If
 
                     If fieldValue = Nothing Or fieldValue = String.Empty Then
@@ -1828,7 +1834,7 @@ Public Class Math
                     If TypeOf cForm Is frmSubEntityItemEditGallanexActivities Then
 
                         ' Only these four names resolve, and only while cForm is the activity
-                        ' edit form.
+                        ' edit form; otherwise the expression is empty and the row is skipped.
                         Select Case DisplyName.ToUpper
                             Case "Duration".ToUpper
                                 ' Duration is inserted in its default string form, unescaped
@@ -1852,12 +1858,17 @@ Public Class Math
                                 ' Text gives plain text without formatting codes before it is
                                 ' escaped. Text that is not valid RTF makes the Rtf setter
                                 ' throw.
-                                Dim UtilityRich As New System.Windows.Forms.RichTextBox
-                                UtilityRich.Rtf = CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Details
-                                MathFunction = MathFunction.Replace("[" & ReplacableText & "]", EscapeLiteral(UtilityRich.Text))
+                                Using UtilityRich As New System.Windows.Forms.RichTextBox
+                                    UtilityRich.Rtf = CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Details
+                                    MathFunction = MathFunction.Replace("[" & ReplacableText & "]", EscapeLiteral(UtilityRich.Text))
+                                End Using
 
+                            Case Else
+                                Return String.Empty
                         End Select
 
+                    Else
+                        Return String.Empty
                     End If
 
 

@@ -544,9 +544,8 @@ Public Class Math
                 Dim sTempField As String = cRow.Item("OverRideField").ToString
                 Dim sOverrideFieldName As String = String.Empty
                 ' With both brackets present, this takes the name between them. An empty
-                ' OverRideField makes the length -1, so Substring throws and the whole row fails
-                ' before anything is calculated.
-                If sTempField IsNot Nothing Then sOverrideFieldName = sTempField.Substring(sTempField.IndexOf("[") + 1, sTempField.IndexOf("]") - sTempField.IndexOf("[") - 1)
+                ' OverRideField means no override.
+                If Not String.IsNullOrEmpty(sTempField) Then sOverrideFieldName = sTempField.Substring(sTempField.IndexOf("[") + 1, sTempField.IndexOf("]") - sTempField.IndexOf("[") - 1)
 
                 If sOverrideFieldName IsNot String.Empty Then
                     If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
@@ -655,7 +654,7 @@ Public Class Math
                                         If cList.Count > 0 Then CurrentContact = cList(0)
                                     Case ACTData.ACTTableName.TBL_CUSTOM
                                         Dim cSortCriteria(0) As Act.Shared.Collections.SortCriteria
-                                        cSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_CONTACT.FULLNAME", True), System.ComponentModel.ListSortDirection.Ascending)
+                                        cSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.FULLNAME", True), System.ComponentModel.ListSortDirection.Ascending)
                                         ' EntityRecord must be a CustomSubEntityGallanex here, or
                                         ' the implicit conversion fails.
                                         Dim cCustomEntity As CustomSubEntityGallanex = EntityRecord
@@ -1066,8 +1065,8 @@ Public Class Math
                         ' The result field is resolved only against the host table, so it must
                         ' belong to the host entity. If it cannot be resolved, the descriptor
                         ' stays Nothing and reading ACTFieldType in the write below throws.
-                        ' sFieldUpdate is cleared after a lookup, so the "(none)" test further
-                        ' down passes for any real target.
+                        ' sFieldUpdate is kept for the fallback lookups when a write fails.
+                        Dim sFieldUpdateSaved As String = sFieldUpdate
                         If Not sFieldUpdate = "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 cContactAttributeDescriptor = Contacts.GetContactFieldDescriptorByANY(sFieldUpdate, HostFramework)
@@ -1092,6 +1091,7 @@ Public Class Math
                                 sFieldUpdate = ""
                             End If
                         End If
+                        sFieldUpdate = sFieldUpdateSaved
 
                         ' A formula that wraps a date token in '#' gets doubled hashes after
                         ' substitution, because date values are already inlined as #value#. So
@@ -1339,12 +1339,15 @@ Public Class Math
                                         Case CType(1, FieldDataType), CType(2, FieldDataType), CType(3, FieldDataType), CType(4, FieldDataType), CType(5, FieldDataType), CType(6, FieldDataType), CType(16, FieldDataType), CType(17, FieldDataType)
                                             ' An opportunity field aliased STAGE is set through
                                             ' the stage list. GetStages is called with the result
-                                            ' and the first match becomes the stage, so a result
-                                            ' that matches no stage makes stages(0) fail.
+                                            ' and the first match becomes the stage and is saved; a
+                                            ' result that matches no stage leaves it unchanged.
                                             If cOpportunityAttributeDescriptor.Alias.ToString.ToUpper = "STAGE" Then
                                                 Dim cManager As Act.Framework.Opportunities.StageManager = New Act.Framework.Opportunities.StageManager(HostFramework)
                                                 Dim stages As Act.Framework.Opportunities.Stage() = cManager.GetStages(oTempValue)
-                                                CurrentOpportunity.Stage = stages(0)
+                                                If stages IsNot Nothing AndAlso stages.Length > 0 Then
+                                                    CurrentOpportunity.Stage = stages(0)
+                                                    CurrentOpportunity.Update()
+                                                End If
                                             Else
                                                 If TypeOf (oTempValue) Is DateTime Then
                                                     Try

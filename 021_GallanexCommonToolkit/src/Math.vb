@@ -2074,7 +2074,7 @@ Public Class Math
                                 If ResultsFieldDescriptor.Alias.ToString.ToUpper = "STAGE" Then
                                     Dim SM As New Act.Framework.Opportunities.StageManager(HostFramework)
                                     Dim sa() As Stage = SM.GetStages(objValue)
-                                    CurrentOpportunity.Stage = sa(0)
+                                    If sa IsNot Nothing AndAlso sa.Length > 0 Then CurrentOpportunity.Stage = sa(0)
 
                                 Else
                                     ResultsFieldDescriptor.SetValue(CurrentOpportunity, objValue)
