@@ -603,9 +603,13 @@ Public Class Preferences_SocialNetworking
 
             Return Value
         Catch ex As Exception
-            ' Any failure in the block above waits 5 seconds and retries the write once. The
-            ' result is Nothing whether or not the retry succeeds, so Nothing here does not mean
-            ' the file was left unsaved.
+            ' Any failure in the block above waits 5 seconds and retries the write once, provided
+            ' the settings table was loaded. The result is Nothing whether or not the retry
+            ' succeeds, so Nothing here does not mean the file was left unsaved.
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return Nothing
+            End If
             Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

@@ -616,7 +616,12 @@ Public Class Preferences_SocialNetworking
         Catch Ex As Exception
             ' Any failure above lands here, including a failed lookup or add. The row in
             ' memory may already hold the new value, so GetValue can return it even when the
-            ' file was not written. One retry follows after 1 second.
+            ' file was not written. One retry follows after 1 second, unless the settings
+            ' table was never loaded: writing the empty data set would erase the file.
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then
+                Common.Utilities.LogError.Write(Ex, "PreferencesDataSet:SetValue")
+                Return Nothing
+            End If
             System.Threading.Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename) ' must be written in readable xml (not encrytped) since we allow access to the text file.

@@ -535,6 +535,10 @@ Public Class Preferences_SocialNetworking
             oDataSetConfig.WriteXml(AppConfigFilename)
             Return Value
         Catch ex As Exception
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return Nothing
+            End If
             'wait a few seconds then try once more
             Threading.Thread.Sleep(5000)
             Try
