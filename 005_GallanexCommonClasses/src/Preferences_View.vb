@@ -141,7 +141,10 @@ Public Class Preferences_View
     Public ReadOnly Property ConfigFilenameCurrentDatabase() As String
         Get
             If ImpactSharedPreferences Then
-                Return PreferenceFolderShared + ".Config.xml"
+                ' "Config.xml" is the name the first-time copy gives the entity's file; a
+                ' ".Config.xml" that earlier versions wrote is kept in use.
+                If File.Exists(PreferenceFolderShared + ".Config.xml") Then Return PreferenceFolderShared + ".Config.xml"
+                Return PreferenceFolderShared + "Config.xml"
             Else
                 Return PreferenceFolder + "CurrentDatabase\" + CurrentDatabaseName + "\" + EntityName + ".Config.xml"
             End If

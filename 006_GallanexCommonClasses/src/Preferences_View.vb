@@ -175,8 +175,11 @@ Public Class Preferences_View
         ' Shared file names carry no entity prefix because the shared folder is already specific
         ' to one entity. Per-database names need the prefix because all entities share one folder.
         ' For example, "C:\Prefs\", "Sales" and "Contact" give
-        ' "C:\Prefs\CurrentDatabase\Sales\Contact.Config.xml".
-        Return PreferenceFolderShared & ".Config.xml"
+        ' "C:\Prefs\CurrentDatabase\Sales\Contact.Config.xml". "Config.xml" is the name the
+        ' first-time copy gives the entity's file; a ".Config.xml" that earlier versions wrote
+        ' is kept in use.
+        If File.Exists(PreferenceFolderShared & ".Config.xml") Then Return PreferenceFolderShared & ".Config.xml"
+        Return PreferenceFolderShared & "Config.xml"
       Else
         Return PreferenceFolder & "CurrentDatabase\" & CurrentDatabaseName & "\" & EntityName & ".Config.xml"
       End If

@@ -211,7 +211,10 @@ Public Class Preferences_View
         Get
 
             If Me.ImpactSharedPreferences Then
-                Return Me.PreferenceFolderShared & ".Config.xml"
+                ' "Config.xml" is the name the first-time copy gives the entity's file; a
+                ' ".Config.xml" that earlier versions wrote is kept in use.
+                If File.Exists(Me.PreferenceFolderShared & ".Config.xml") Then Return Me.PreferenceFolderShared & ".Config.xml"
+                Return Me.PreferenceFolderShared & "Config.xml"
             Else
                 Return Me.PreferenceFolder & "CurrentDatabase\" & Me.CurrentDatabaseName & "\" & Me.EntityName & ".Config.xml"
             End If
