@@ -136,6 +136,7 @@ Public Class Preferences_Timeline
 				' default value.
 				System.IO.File.Delete(ConfigFilename)
 				CreateConfigXMlFile()
+				oDataSetConfig.Reset()
 				oDataSetConfig.ReadXml(ConfigFilename)
 				oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
 			End Try
@@ -364,15 +365,18 @@ Public Class Preferences_Timeline
 			End If
 			Return Value
 		Catch ex As Exception
-			' On a failed write, waits 3 seconds and tries once more. The result is Nothing
-			' whether or not the retry works.
-			System.Threading.Thread.Sleep(3000)
-			Try
-				oDataSetConfig.WriteXml(ConfigFilename)
-			Catch exx As Exception
-				LogError.Write(exx, "PreferencesDataSet:SetValue")
-				Return Nothing
-			End Try
+			LogError.Write(ex, "PreferencesDataSet:SetValue")
+			' When the config table is loaded, waits 3 seconds and tries the write once more.
+			' The result is Nothing whether or not the retry works.
+			If oDataSetConfig.Tables.Contains(ConfigTableName) Then
+				System.Threading.Thread.Sleep(3000)
+				Try
+					oDataSetConfig.WriteXml(ConfigFilename)
+				Catch exx As Exception
+					LogError.Write(exx, "PreferencesDataSet:SetValue")
+					Return Nothing
+				End Try
+			End If
 			Return Nothing
 		End Try
 	End Function
@@ -408,8 +412,8 @@ Public Class UpgradePreferences
 				For Each s As String In sFiles
 					Try
 						' The rename is skipped when a file with the new name already exists,
-						' so an existing V7 file is kept.
-						If Not System.IO.File.Exists(s.Replace("v6", "V7")) Then My.Computer.FileSystem.RenameFile(s, Computer.JustFileName(s).Replace("v6", "V7"))
+						' so an existing V11 file is kept.
+						If Not System.IO.File.Exists(s.Replace("v6", "V11")) Then My.Computer.FileSystem.RenameFile(s, Computer.JustFileName(s).Replace("v6", "V11"))
 					Catch ex As Exception
 						Call LogError.Write(ex, "UpgradePreferencesV6toV7:RenameFile")
 					End Try

@@ -114,6 +114,7 @@ Public Class Preferences_Timeline
             ' without tables.
             File.Delete(ConfigFilename)
             CreateConfigXMlFile()
+            oDataSetConfig.Reset()
             oDataSetConfig.ReadXml(ConfigFilename)
             oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
          End Try
@@ -316,15 +317,18 @@ Public Class Preferences_Timeline
          End If
          Return Value
       Catch ex As Exception
-         ' On any failure it waits 3 seconds and makes one more write attempt. It returns Nothing
-         ' whether or not that attempt succeeds.
-         Threading.Thread.Sleep(3000)
-         Try
-            oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
-         Catch ax As Exception
-            LogError.Write(ax, "PreferencesDataSet:SetValue")
-            Return Nothing
-         End Try
+         LogError.Write(ex, "PreferencesDataSet:SetValue")
+         ' When the config table is loaded, it waits 3 seconds and makes one more write attempt.
+         ' It returns Nothing whether or not that attempt succeeds.
+         If oDataSetConfig.Tables.Contains(ConfigTableName) Then
+            Threading.Thread.Sleep(3000)
+            Try
+               oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
+            Catch ax As Exception
+               LogError.Write(ax, "PreferencesDataSet:SetValue")
+               Return Nothing
+            End Try
+         End If
          Return Nothing
       End Try
 
