@@ -94,7 +94,7 @@ Public Class EditorCode
     ''' </summary>
     Private Sub uiBtnCreateActivity_Click(sender As Object, e As EventArgs) Handles uiBtnCreateActivity.Click
         Dim sCode As StringBuilder = GenerateCannedRoutineString()
-        RTFCodeEdit.Text = sCode.ToString()
+        If sCode IsNot Nothing Then RTFCodeEdit.Text = sCode.ToString()
     End Sub
 
     ''' <summary>
@@ -156,7 +156,7 @@ Public Class EditorCode
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim sCode As StringBuilder = GenerateCannedRoutineFieldValue()
-        RTFCodeEdit.Text = sCode.ToString()
+        If sCode IsNot Nothing AndAlso sCode.Length > 0 Then RTFCodeEdit.Text = sCode.ToString()
     End Sub
 
     Private Function GenerateCannedRoutineFieldValue() As StringBuilder
