@@ -19,11 +19,11 @@ Public Class frmBaseNote
         ''' </summary>
         Solid = -1
         DiaganolTop = 45
-        DiaganolBottom = 180
+        DiaganolBottom = 135
         HorizontalTop = 90
         HorizontalBottom = 270
         VerticalLeft = 0
-        VerticalRight = 135
+        VerticalRight = 180
     End Enum
 
     Public Property isDocked() As Boolean
@@ -74,6 +74,10 @@ Public Class frmBaseNote
     Private Shared Function CreateRoundRectRgn(ByVal nLeftRect As Integer, ByVal nTopRect As Integer, _
      ByVal nRightRect As Integer, ByVal nBottomRect As Integer, _
      ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
+    End Function
+
+    <DllImport("Gdi32.dll")> _
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
     End Function
 
 #Region "Constants"
@@ -225,7 +229,14 @@ Public Class frmBaseNote
             Try
                 ' The rounded region is rebuilt here to match the new size. Edge resizing does not
                 ' rebuild it.
-                Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+                Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)
+                Dim oldRegion As Region = Me.Region
+                Try
+                    Me.Region = Region.FromHrgn(hRgn)
+                Finally
+                    DeleteObject(hRgn)
+                End Try
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
             Catch ex As Exception
                 'no op
             End Try

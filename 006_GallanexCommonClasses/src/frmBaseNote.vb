@@ -20,6 +20,7 @@ Public Class frmBaseNote
             ByVal nBottomRect As Integer, _
             ByVal nWidthEllipse As Integer, _
             ByVal nHeightEllipse As Integer) As IntPtr
+    Private Declare Function DeleteObject Lib "Gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 
     ''' <summary>
     ''' These limits apply only to the resize handlers in this form.
@@ -165,11 +166,11 @@ Public Class frmBaseNote
     Public Enum GradientModes As Integer
         Solid = -1
         DiaganolTop = 45
-        DiaganolBottom = 180
+        DiaganolBottom = 135
         HorizontalTop = 90
         HorizontalBottom = 270
         VerticalLeft = 0
-        VerticalRight = 135
+        VerticalRight = 180
     End Enum
 
     Public Property GradientMode() As GradientModes
@@ -442,7 +443,14 @@ Public Class frmBaseNote
             Try
                 ' A 5 px rounded corner is applied on every move. Only this corner grip resets
                 ' Region; the edge grips do not.
-                Me.Region = System.Drawing.Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+                Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)
+                Dim oldRegion As System.Drawing.Region = Me.Region
+                Try
+                    Me.Region = System.Drawing.Region.FromHrgn(hRgn)
+                Finally
+                    DeleteObject(hRgn)
+                End Try
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
             Catch ex As Exception
 
             End Try

@@ -47,6 +47,9 @@ Private Shared Function CreateRoundRectRgn( _
    ByVal nHeightEllipse As Integer _
 ) As IntPtr
     End Function
+    <DllImport("Gdi32.dll")> _
+Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
 #End Region
 
     Public Sub New()
@@ -179,11 +182,11 @@ Private Shared Function CreateRoundRectRgn( _
     Public Enum GradientModes
         Solid = -1
         DiaganolTop = 45
-        DiaganolBottom = 180
+        DiaganolBottom = 135
         HorizontalTop = 90
         HorizontalBottom = 270
         VerticalLeft = 0
-        VerticalRight = 135
+        VerticalRight = 180
     End Enum
     Public Property GradientMode() As GradientModes
         Get
@@ -376,7 +379,14 @@ Private Shared Function CreateRoundRectRgn( _
             Try
                 ' The region is rebuilt on every move because a region does not follow the form's
                 ' size. It is clipped to rounded corners with a 5 x 5 ellipse.
-                Me.Region = System.Drawing.Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+                Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)
+                Dim oldRegion As System.Drawing.Region = Me.Region
+                Try
+                    Me.Region = System.Drawing.Region.FromHrgn(hRgn)
+                Finally
+                    DeleteObject(hRgn)
+                End Try
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
             Catch ex As Exception
             End Try
             ' Brings back the note text and footer if they were hidden.

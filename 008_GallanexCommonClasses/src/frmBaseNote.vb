@@ -19,6 +19,7 @@ Public Class frmBaseNote
     Friend _Tempheight As Integer, _Tempwidth As Integer, _TempX As Integer, _TempY As Integer
     Friend _isDocked As Boolean
     Private Declare Function CreateRoundRectRgn Lib "Gdi32.dll" (ByVal nLeftRect As Integer, ByVal nTopRect As Integer, ByVal nRightRect As Integer, ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
+    Private Declare Function DeleteObject Lib "Gdi32.dll" (ByVal hObject As IntPtr) As Boolean
     Private _NoteRTF As String
     Private _Color1 As System.Drawing.Color
     Private _Color2 As System.Drawing.Color
@@ -45,11 +46,11 @@ Public Class frmBaseNote
 
         Solid = -1
         DiaganolTop = 45
-        DiaganolBottom = 180
+        DiaganolBottom = 135
         HorizontalTop = 90
         HorizontalBottom = 270
         VerticalLeft = 0
-        VerticalRight = 135
+        VerticalRight = 180
     End Enum
 
     Public Sub New()
@@ -369,7 +370,14 @@ Public Class frmBaseNote
 
                 ' The window region is a fixed shape, so it is rebuilt after every size change to
                 ' keep 5 px rounded corners.
-                Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+                Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)
+                Dim oldRegion As Region = Me.Region
+                Try
+                    Me.Region = Region.FromHrgn(hRgn)
+                Finally
+                    DeleteObject(hRgn)
+                End Try
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
             Catch ex As Exception
             End Try
 

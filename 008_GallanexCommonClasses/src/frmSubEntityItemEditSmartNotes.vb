@@ -447,11 +447,11 @@ Partial Public Class frmSubEntityItemEditSmartNotes
     Enum GradientModes
         Solid = -1
         DiaganolTop = 45
-        DiaganolBottom = 180
+        DiaganolBottom = 135
         HorizontalTop = 90
         HorizontalBottom = 270
         VerticalLeft = 0
-        VerticalRight = 135
+        VerticalRight = 180
     End Enum
 
     Public Property GradientMode() As GradientModes
