@@ -181,7 +181,7 @@ Partial Public Class frmContactEditGallanex
                 Dim e As New CustomEntityItemEventArgs(EntityBindingSource.Current, _ParentEntityItem, Me.EntityName, _EntityManager, _EntityBindingSource, Nothing, Nothing)
                 RaiseEvent CustomSubEntityIsDirty(cObject, e)
             End If
-            Me.usrPanelNavBar.isDirty = Value
+            If Me.usrPanelNavBar IsNot Nothing Then Me.usrPanelNavBar.isDirty = Value
         End Set
         Get
             Return _isDirty
@@ -481,12 +481,19 @@ Partial Public Class frmContactEditGallanex
                 Using FileStream As New FileStream(ImageFileName, FileMode.Open)
                     FormIcon = System.Drawing.Image.FromStream(FileStream)
                 End Using
-                Me.Icon = System.Drawing.Icon.FromHandle(FormIcon.GetHicon)
+                Dim hIcon As IntPtr = FormIcon.GetHicon
+                Using TempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(TempIcon.Clone(), System.Drawing.Icon)
+                End Using
+                DestroyIcon(hIcon)
+                FormIcon.Dispose()
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
         End Try
     End Sub
+    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
     ''' <summary>
     ''' The argument is not used.
     ''' </summary>
@@ -834,7 +841,7 @@ Partial Public Class frmContactEditGallanex
     End Function
     ''' <summary>
     ''' This handler and FormClosing below both handle Closing and share DialogResult.
-    ''' FormClosing sets Abort when the user declines to cancel, and Abort here keeps the window
+    ''' FormClosing sets None when the user declines to cancel. Abort here keeps the window
     ''' open. OK means Save &amp; Close has already saved. Cancel closes without saving. Any
     ''' other result saves first and keeps the window open if that save fails. That includes
     ''' None, which a modeless window keeps when closed from the title bar.
@@ -913,8 +920,8 @@ Partial Public Class frmContactEditGallanex
                 DResult = MessageBox.Show("Are you sure you want to cancel changes?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             End If
             ' Yes keeps DialogResult at Cancel and tells listeners through
-            ' CustomSubEntityCancel. No turns it into Abort, which the other Closing handler
-            ' reads as keep the window open.
+            ' CustomSubEntityCancel. No keeps the window open and clears DialogResult to None,
+            ' so a later close is not refused.
             If DResult = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
@@ -922,7 +929,7 @@ Partial Public Class frmContactEditGallanex
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, evt)
             Else
                 e.Cancel = True
-                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Me.DialogResult = Windows.Forms.DialogResult.None
             End If
         End If
     End Sub
@@ -1465,6 +1472,7 @@ Partial Public Class frmContactEditGallanex
                 Catch ex As Exception
                     Gallanex.Common.Utilities.LogError.Write(ex, "ToolKitDesigner.ShowDialog")
                 End Try
+                Designer.Dispose()
                 ' Formulas and layout are reloaded from files the designer may have changed.
                 ' LayoutChanged rebinds the new controls.
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(Me.EntityName)
@@ -1658,9 +1666,9 @@ Partial Public Class frmContactEditGallanex
                 Next
 
                 UpdateNavBar()
+                Dim evt As New CustomEntityItemEventArgs(EntityBindingSource.Current, _ParentEntityItem, Me.EntityName, _EntityManager, _EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, evt)
             End If
-            Dim evt As New CustomEntityItemEventArgs(EntityBindingSource.Current, _ParentEntityItem, Me.EntityName, _EntityManager, _EntityBindingSource, Nothing, Nothing)
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, evt)
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "btnNew_Click")
         End Try
@@ -1721,13 +1729,16 @@ Partial Public Class frmContactEditGallanex
             Dim cColor As Color = Me.BackColor
             Me.BackColor = Color.White
             Application.DoEvents()
-            Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-            If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
-            ' Restores what was hidden or changed for printing.
-            Me.usrPanelNavBar.Visible = True
-            Me.BackColor = cColor
+            Try
+                Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
+                ' Restores what was hidden or changed for printing.
+                Me.usrPanelNavBar.Visible = True
+                Me.BackColor = cColor
+            End Try
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
@@ -1808,8 +1819,8 @@ Partial Public Class frmContactEditGallanex
                 ' Unbinding before disposal removes handlers and context references from the
                 ' old controls.
                 UnBindControls()
-                For Each cControl As Control In Me.Controls
-                    cControl.Dispose()
+                For iControl As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(iControl).Dispose()
                 Next
                 Me.Controls.Clear()
                 ' A white fill panel sits on the form while the new layout loads, and is

@@ -674,7 +674,7 @@ Public Class frmContactEditGallanex
                 Exit Sub
             Else
                 e.Cancel = True
-                Me.DialogResult = DialogResult.Abort
+                Me.DialogResult = DialogResult.None
                 Exit Sub
             End If
         End If
@@ -1079,6 +1079,7 @@ Public Class frmContactEditGallanex
 
             Catch ex As Exception
             End Try
+            objDesigner.Dispose()
 
             Me.DialogResult = Windows.Forms.DialogResult.Ignore
             Me.Close()
@@ -1233,9 +1234,9 @@ Public Class frmContactEditGallanex
                     End If
                 Next
                 UpdateNavBar()
+                Dim et As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, et)
             End If
-            Dim et As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, et)
 
         Catch ex As Exception
             LogError.Write(ex, "btnNew_Click")
@@ -1327,11 +1328,13 @@ Public Class frmContactEditGallanex
                 Dim Backmeup As Color = Me.BackColor
                 Me.BackColor = System.Drawing.Color.White
                 Application.DoEvents()
-                Me.PrintForm1.Print(Me, 0 Or 4)
-
-                If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                Me.usrPanelNavBar.Visible = True
-                Me.BackColor = Backmeup
+                Try
+                    Me.PrintForm1.Print(Me, 0 Or 4)
+                Finally
+                    If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    Me.usrPanelNavBar.Visible = True
+                    Me.BackColor = Backmeup
+                End Try
             End If
 
         Catch ex As Exception
