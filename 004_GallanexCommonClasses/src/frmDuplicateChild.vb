@@ -47,7 +47,11 @@ Public Class frmDuplicateChild
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' An invalid name leaves the dialog open so the user can correct it.
         If Not CustomSubEntity.isGoodCustomTableName(txtDisplayName.Text) Then Exit Sub
-        If Not CreateNewTable(txtDisplayName.Text) Then Exit Sub
+        ' The form is disabled during the copy, so input handled by DoEvents cannot re-enter it.
+        Me.Enabled = False
+        Dim created As Boolean = CreateNewTable(txtDisplayName.Text)
+        Me.Enabled = True
+        If Not created Then Exit Sub
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -117,7 +121,7 @@ Public Class frmDuplicateChild
                             Try
                                 ' Each link type has its own Try, so a failure with companies does
                                 ' not stop contacts, groups or opportunities. These failures are
-                                ' dropped without logging, and empty lists are not set.
+                                ' logged, and empty lists are not set.
                                 If Not sourceENT.GetCompanies(Nothing) Is Nothing Then
                                     If sourceENT.GetCompanies(Nothing).Count > 0 Then
                                         entity.SetCompanies(sourceENT.GetCompanies(Nothing))
@@ -126,6 +130,7 @@ Public Class frmDuplicateChild
                                 End If
 
                             Catch ex As Exception
+                                Call LogError.Write(ex, "frmDuplicateChild:SetCompanies")
                             End Try
 
                             Try
@@ -135,6 +140,7 @@ Public Class frmDuplicateChild
                                     End If
                                 End If
                             Catch ex As Exception
+                                Call LogError.Write(ex, "frmDuplicateChild:SetContacts")
                             End Try
 
                             Try
@@ -144,6 +150,7 @@ Public Class frmDuplicateChild
                                     End If
                                 End If
                             Catch ex As Exception
+                                Call LogError.Write(ex, "frmDuplicateChild:SetGroups")
                             End Try
 
 
@@ -154,6 +161,7 @@ Public Class frmDuplicateChild
                                     End If
                                 End If
                             Catch ex As Exception
+                                Call LogError.Write(ex, "frmDuplicateChild:SetOpportunities")
                             End Try
 
 

@@ -74,8 +74,14 @@ Public Class frmDuplicateChild
         End If
 
 
-        ' The dialog closes with OK whatever CreateNewTable returns. Failures are only logged.
-        Call CreateNewTable(Me.txtDisplayName.Text)
+        ' The dialog closes with OK only when CreateNewTable succeeds. The form is disabled
+        ' while it runs, so input processed during the copy cannot re-enter it.
+        Me.Enabled = False
+        Dim created As Boolean = CreateNewTable(Me.txtDisplayName.Text)
+        Me.Enabled = True
+        If Not created Then
+            Return
+        End If
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -156,7 +162,7 @@ Public Class frmDuplicateChild
 
                         DestinationEntity = DestinationEntityManager.CreateCustomEntity
 
-                        ' Each link type has its own empty handler, so a failure on companies does
+                        ' Each link type has its own logging handler, so a failure on companies does
                         ' not stop contacts, groups, opportunities or the field copy.
                         Try
                             If SourceEntity.GetCompanies(Nothing) IsNot Nothing Then
@@ -165,6 +171,7 @@ Public Class frmDuplicateChild
                                 End If
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetCompanies")
                         End Try
 
                         Try
@@ -174,6 +181,7 @@ Public Class frmDuplicateChild
                                 End If
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetContacts")
                         End Try
 
                         Try
@@ -183,6 +191,7 @@ Public Class frmDuplicateChild
                                 End If
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetGroups")
                         End Try
 
                         Try
@@ -192,6 +201,7 @@ Public Class frmDuplicateChild
                                 End If
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetOpportunities")
                         End Try
 
                         Dim DestinationFieldDescriptor As CustomEntityFieldDescriptor = Nothing

@@ -138,7 +138,7 @@ Public Class frmDuplicateChildv10
 
                         NewEntity = Me.DestinationEntityManager.CreateCustomEntity()
                         ' Each link type has its own Try, so a failure copying one kind of link
-                        ' does not stop the others. These failures are not logged.
+                        ' does not stop the others. These failures are logged.
                         Try
                             ' Links are copied only for record types the new table is attached to,
                             ' and empty or Nothing lists are skipped.
@@ -151,7 +151,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex As Exception
-
+                            Global.Gallanex.Common.Utilities.LogError.Write(ex, "frmDuplicateChildv10:SetCompanies")
                         End Try
                         Try
                             If chkContacts.Checked = True Then
@@ -163,7 +163,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex As Exception
-
+                            Global.Gallanex.Common.Utilities.LogError.Write(ex, "frmDuplicateChildv10:SetContacts")
                         End Try
                         Try
                             If chkGroups.Checked = True Then
@@ -175,7 +175,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex As Exception
-
+                            Global.Gallanex.Common.Utilities.LogError.Write(ex, "frmDuplicateChildv10:SetGroups")
                         End Try
                         Try
                             If chkOpps.Checked = True Then
@@ -187,7 +187,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex As Exception
-
+                            Global.Gallanex.Common.Utilities.LogError.Write(ex, "frmDuplicateChildv10:SetOpportunities")
                         End Try
 
                         Dim newFieldDescriptior As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Nothing

@@ -261,7 +261,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex2 As Exception
-
+                            Utilities.LogError.Write(ex2, "frmDuplicateChildv10:SetContacts")
                         End Try
 
                         Try
@@ -274,7 +274,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex2 As Exception
-
+                            Utilities.LogError.Write(ex2, "frmDuplicateChildv10:SetCompanies")
                         End Try
 
                         Try
@@ -287,7 +287,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex2 As Exception
-
+                            Utilities.LogError.Write(ex2, "frmDuplicateChildv10:SetGroups")
                         End Try
 
                         Try
@@ -300,7 +300,7 @@ Public Class frmDuplicateChildv10
                                 End If
                             End If
                         Catch ex2 As Exception
-
+                            Utilities.LogError.Write(ex2, "frmDuplicateChildv10:SetOpportunities")
                         End Try
 
                         'copy fields from original record

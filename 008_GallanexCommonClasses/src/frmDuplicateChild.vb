@@ -46,8 +46,15 @@ Public Class frmDuplicateChild
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' The raw text is passed on, and trimming happens inside CreateNewTable.
-        If CheckTableName() Then CreateNewTable(txtDisplayName.Text)
+        ' The raw text is passed on, and trimming happens inside CreateNewTable. The dialog
+        ' closes with OK only once the table is created, so a refused name or a failed copy
+        ' keeps it open. The form is disabled during the copy, so input handled by DoEvents
+        ' cannot re-enter it.
+        If Not CheckTableName() Then Return
+        Me.Enabled = False
+        Dim created As Boolean = CreateNewTable(txtDisplayName.Text)
+        Me.Enabled = True
+        If created Then Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
@@ -198,18 +205,20 @@ Public Class frmDuplicateChild
 
                         'copy companies and contacts
                         Try
-                            ' Each link type has its own Try with an empty Catch, so a failure in
+                            ' Each link type has its own Try with a logging Catch, so a failure in
                             ' one leaves the other links and the field copy running.
                             If Not OriginalCustomSubEntity.GetCompanies(Nothing) Is Nothing AndAlso OriginalCustomSubEntity.GetCompanies(Nothing).Count > 0 Then
                                 NewCustomSubEntity.SetCompanies(OriginalCustomSubEntity.GetCompanies(Nothing))
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetCompanies")
                         End Try
                         Try
                             If Not OriginalCustomSubEntity.GetContacts(Nothing) Is Nothing AndAlso OriginalCustomSubEntity.GetContacts(Nothing).Count > 0 Then
                                 NewCustomSubEntity.SetContacts(OriginalCustomSubEntity.GetContacts(Nothing))
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetContacts")
                         End Try
 
                         Try
@@ -218,6 +227,7 @@ Public Class frmDuplicateChild
                                 NewCustomSubEntity.SetGroups(OriginalCustomSubEntity.GetGroups(Nothing))
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetGroups")
                         End Try
                         Try
 
@@ -225,6 +235,7 @@ Public Class frmDuplicateChild
                                 NewCustomSubEntity.SetOpportunities(OriginalCustomSubEntity.GetOpportunities(Nothing))
                             End If
                         Catch ex As Exception
+                            LogError.Write(ex, "frmDuplicateChild:SetOpportunities")
                         End Try
 
                         Dim fdm As CustomEntityFieldDescriptor = Nothing
