@@ -69,7 +69,7 @@ Partial Public Class frmEditProducts
             Return _RememberLastPosition
         End Get
         Set(ByVal value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 

@@ -55,10 +55,7 @@ Partial Public Class frmEditProducts
             Return _RememberLastPosition
         End Get
         Set(value As Boolean)
-            ' The field starts True, so the getter returns True only until the setter first runs.
-            ' After any assignment it returns False, whatever value was passed.
-            _RememberLastPosition = False 'This is always false.
-            'This causes problems since this is not always the same record.
+            _RememberLastPosition = value
         End Set
     End Property
 

@@ -194,7 +194,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
         End Get
         Set(ByVal value As Boolean)
 
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 #End Region
