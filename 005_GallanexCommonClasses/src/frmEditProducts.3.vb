@@ -133,8 +133,8 @@ Partial Public Class frmEditProducts
     End Sub
 
     ''' <summary>
-    ''' Abort marks a cancel the user declined in FormClosing, and the form stays open. Cancel
-    ''' closes without saving. Any other result must pass SaveChanges, or the close is refused.
+    ''' Abort keeps the form open. Cancel closes without saving. Any other result must pass
+    ''' SaveChanges, or the close is refused.
     ''' </summary>
     Private Sub frmEntitytItemEditGallanex_Closing(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Try
@@ -145,8 +145,6 @@ Partial Public Class frmEditProducts
 
             If Me.DialogResult = System.Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
-                Exit Sub
             Else
                 If SaveChanges() = True Then
                     e.Cancel = False
@@ -154,7 +152,6 @@ Partial Public Class frmEditProducts
                     ' Listeners get Close before the close-time math runs. On the Cancel path,
                     ' that math runs in FormClosing instead.
                     CalculateMathFunctions(MathMode.FormClose)
-                    Exit Sub
                 Else
                     e.Cancel = True
                 End If
@@ -189,8 +186,8 @@ Partial Public Class frmEditProducts
     End Sub
 
     ''' <summary>
-    ''' This handler is a second Closing handler on the same form. It turns a refused cancel into
-    ''' Abort, which the save handler reads as keep open.
+    ''' This handler is a second Closing handler on the same form. A refused cancel keeps the form
+    ''' open and clears DialogResult.
     ''' </summary>
     Private Sub FormClosing(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If Me.DialogResult = System.Windows.Forms.DialogResult.Cancel Then
@@ -208,12 +205,13 @@ Partial Public Class frmEditProducts
             If ans = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
                 CalculateMathFunctions(MathMode.FormClose)
             Else
                 e.Cancel = True
-                ' Abort is used only as a keep-open marker. Another handler that sees it leaves
-                ' the form open rather than saving.
-                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+                ' No keeps the form open and clears DialogResult to None, so a later close is not
+                ' refused.
+                Me.DialogResult = System.Windows.Forms.DialogResult.None
             End If
 
         End If

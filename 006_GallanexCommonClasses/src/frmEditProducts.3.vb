@@ -140,23 +140,19 @@ Partial Public Class frmEditProducts
     End Sub
     Private Sub frmEntitytItemEditGallanex_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         Try
-            ' Abort is the marker FormClosing sets when the user declines to discard changes, and
-            ' here it keeps the form open.
+            ' Abort keeps the form open if a caller sets it. A declined cancel leaves None, so a
+            ' later close saves first.
             If DialogResult = System.Windows.Forms.DialogResult.Abort Then
                 e.Cancel = True
                 Exit Sub 'In dialog this was set to cancel to stop the dialog closure but not suppress focus away from bindings
             ElseIf DialogResult = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
-                Exit Sub
-            End If
-            ' Any result other than Abort or Cancel, such as OK, saves first, and a failed save
-            ' keeps the form open.
-            If SaveChanges() Then
+                ' Any result other than Abort or Cancel, such as OK, saves first, and a failed save
+                ' keeps the form open.
+            ElseIf SaveChanges() Then
                 e.Cancel = False
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
                 CalculateMathFunctions(MathMode.FormClose)
-                Exit Sub
             Else
                 e.Cancel = True
             End If
@@ -166,8 +162,6 @@ Partial Public Class frmEditProducts
             LogError.Write(ex, "FormClosing:SaveChanges")
         End Try
 
-        ' This is reached only when SaveChanges returned False or threw, because every other
-        ' branch above exits first.
         Try
             Dim pref As String = Me.Name & "_" & Me.EntityName
             Call Preferences_Entity.SetValue(pref & ".X", Me.Location.X)
@@ -205,11 +199,11 @@ Partial Public Class frmEditProducts
             If Msg = System.Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 DialogResult = Windows.Forms.DialogResult.Cancel
-
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
                 CalculateMathFunctions(MathMode.FormClose)
             Else
                 e.Cancel = True
-                DialogResult = Windows.Forms.DialogResult.Abort
+                DialogResult = Windows.Forms.DialogResult.None
             End If
         End If
     End Sub
