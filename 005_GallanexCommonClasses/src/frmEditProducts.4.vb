@@ -43,11 +43,16 @@ Partial Public Class frmEditProducts
                                                                       Me.EntityManagerOpportunityProduct)
                     End If
                     If ceFieldDescriptor IsNot Nothing Then
-                        ' Discount is written from cleaned text before the type switch. If what
-                        ' remains is not a number, Convert.ToDecimal throws and the message is
-                        ' shown by the handler below.
+                        ' Discount is written from cleaned text before the type switch. If nothing
+                        ' remains, zero is stored. If what remains is not a number,
+                        ' Convert.ToDecimal throws and the message is shown by the handler below.
                         If strField.ToUpper = "DISCOUNT" Then
-                            ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, Convert.ToDecimal(Strings.StripNonNumeric(cControl.Text)))
+                            Dim strDiscount As String = Strings.StripNonNumeric(cControl.Text)
+                            If String.IsNullOrEmpty(strDiscount) Then
+                                ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, Decimal.Zero)
+                            Else
+                                ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, Convert.ToDecimal(strDiscount))
+                            End If
                         Else
                             Select Case ceFieldDescriptor.ACTFieldType
                                 Case FieldDataType.DATE_FLD, FieldDataType.DATETIME_FLD, FieldDataType.TIME_FLD
@@ -66,7 +71,11 @@ Partial Public Class frmEditProducts
                                         End If
                                     End If
                                 Case FieldDataType.GUID_FLD
-                                    ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, CType(cControl, Gallanex.Common.Classes.CustomControls.CalendarComboGallanex).DateValue)
+                                    If String.IsNullOrEmpty(cControl.Text) Then
+                                        ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, Nothing)
+                                    Else
+                                        ceFieldDescriptor.SetValue(Me.EntityBindingSource.Current, New Guid(cControl.Text))
+                                    End If
                                 Case FieldDataType.IMAGE_FLD, FieldDataType.LG_IMAGE_FLD
                                     ' A control of another type raises InvalidCastException here.
                                     ' That error is reported below, and this control's children

@@ -43,10 +43,10 @@ Partial Public Class frmEditProducts
 
                     If cEfDx IsNot Nothing Then
                         ' Discount is matched by field name before the type switch. Its text is
-                        ' stripped to digits and converted, so if nothing numeric remains the
-                        ' conversion throws and the catch shows the message.
+                        ' stripped to digits and converted; if nothing remains, zero is stored.
                         If cResult.ToUpper = "DISCOUNT" Then
-                            cEfDx.SetValue(EntityBindingSource.Current, Convert.ToDecimal(Strings.StripNonNumeric(cControl.Text)))
+                            Dim sDiscount As String = Strings.StripNonNumeric(cControl.Text)
+                            cEfDx.SetValue(EntityBindingSource.Current, If(sDiscount = String.Empty, Decimal.Zero, Convert.ToDecimal(sDiscount)))
                         Else
                             Select Case cEfDx.ACTFieldType
                                 Case FieldDataType.CalendarField, FieldDataType.DateField, FieldDataType.DateTimeField
