@@ -1451,9 +1451,9 @@ Partial Public Class frmContactEditGallanex
                     ' The assembly named by the exception may exist in the framework folder
                     ' but not in Plugins. Then, if the user agrees, it is copied into Plugins,
                     ' and ACT! must restart to load it.
-                    If exFileLoad.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                        Dim filePath1 As String = "C:\Windows\Microsoft.NET\Framework\" + exFileLoad.GetType.Assembly.ImageRuntimeVersion + "\" + exFileLoad.FileName + ".dll"
-                        Dim filePath2 As String = System.Windows.Forms.Application.StartupPath + "\Plugins\" + exFileLoad.FileName + ".dll"
+                    If exFileLoad.Message.StartsWith("Could not load file or assembly") Then
+                        Dim filePath1 As String = "C:\Windows\Microsoft.NET\Framework\" + exFileLoad.GetType.Assembly.ImageRuntimeVersion + "\" + exFileLoad.FileName.Split(","c)(0).Trim + ".dll"
+                        Dim filePath2 As String = System.Windows.Forms.Application.StartupPath + "\Plugins\" + exFileLoad.FileName.Split(","c)(0).Trim + ".dll"
                         If IO.File.Exists(filePath1) Then  'Access should be denied
                             If Not IO.File.Exists(filePath2) Then
                                 If MessageBox.Show("ERROR: Could not load file or assembly: " & exFileLoad.FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr &

@@ -334,11 +334,11 @@ Partial Public Class frmEditProducts
                 ' Handles only the case where an assembly copy exists in the framework folder but
                 ' not in the Plugins folder. The user may then copy it, and ACT! must be
                 ' restarted.
-                If ioFileLoadException.Message.Substring(0, 31) = "Could not load file or assembly" Then
+                If ioFileLoadException.Message.StartsWith("Could not load file or assembly") Then
                     ' ImageRuntimeVersion of the assembly that defines FileLoadException gives the
                     ' framework folder name.
-                    Dim sMsFWFile As String = "C:\Windows\Microsoft.NET\Framework\" & ioFileLoadException.GetType.Assembly.ImageRuntimeVersion & "\" & ioFileLoadException.FileName & ".dll"
-                    Dim sPluginFile As String = Application.StartupPath & "\Plugins\" & ioFileLoadException.FileName & ".dll"
+                    Dim sMsFWFile As String = "C:\Windows\Microsoft.NET\Framework\" & ioFileLoadException.GetType.Assembly.ImageRuntimeVersion & "\" & ioFileLoadException.FileName.Split(","c)(0).Trim & ".dll"
+                    Dim sPluginFile As String = Application.StartupPath & "\Plugins\" & ioFileLoadException.FileName.Split(","c)(0).Trim & ".dll"
                     If IO.File.Exists(sMsFWFile) Then
                         If Not IO.File.Exists(sPluginFile) Then
                             If System.Windows.Forms.MessageBox.Show("ERROR: Could not load file or assembly: " & ioFileLoadException.FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr & "Do you want to correct this other plug-ins behavior?", "Impact Suite", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Error, System.Windows.Forms.MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
@@ -353,6 +353,10 @@ Partial Public Class frmEditProducts
                     LogError.Write(ioFileLoadException, ioFileLoadException.Message)
                 End If
             Catch ex As Exception
+                LogError.Write(ex, "OpenDesigner")
+                Exit Sub
+            Finally
+                fDesigner.Dispose()
             End Try
 
             ' The designer may change formulas and layout, so both are reloaded after it closes.
@@ -373,7 +377,7 @@ Partial Public Class frmEditProducts
         Try
             ' Without a nav bar there is nothing to update.
             If usrPanelNavBar Is Nothing Then Exit Sub
-            usrPanelNavBar.UpdateNavBar(EntityBindingSource, Preferences_Entity.PreferenceFolderShared, Me.CurrentLayoutFileName)
+            If Preferences_Entity IsNot Nothing Then usrPanelNavBar.UpdateNavBar(EntityBindingSource, Preferences_Entity.PreferenceFolderShared, Me.CurrentLayoutFileName)
 
             Dim sMainCompany As String = String.Empty
             Dim sSubConstact As String = String.Empty
@@ -394,8 +398,8 @@ Partial Public Class frmEditProducts
                 usrPanelNavBar.mnuDesigner.Visible = Janus.Windows.UI.InheritableBoolean.False
                 usrPanelNavBar.mnuDesigner.Enabled = Janus.Windows.UI.InheritableBoolean.False
             End If
-        Catch
-
+        Catch ex As Exception
+            LogError.Write(ex, "UpdateNavBar")
         End Try
 
     End Sub

@@ -460,11 +460,11 @@ Partial Public Class frmEditProducts
 
                     ' Only assembly-load failures go on to the repair offer. Any other
                     ' FileLoadException is just logged.
-                    If asmLoad.Message.Substring(0, 31) = "Could not load file or assembly" Then
+                    If asmLoad.Message.StartsWith("Could not load file or assembly") Then
 
                         'You may need to copy system.drawing.dll into Windows\Microsoft.NET\Framework\<version #>\ in order for the designer to run.
-                        Dim sMicrosoftPath As String = "C:\Windows\Microsoft.NET\Framework\" & asmLoad.GetType.Assembly.ImageRuntimeVersion & "\" & asmLoad.FileName & ".dll"
-                        Dim sPlugInPath As String = Application.StartupPath & "\Plugins\" & asmLoad.FileName & ".dll"
+                        Dim sMicrosoftPath As String = "C:\Windows\Microsoft.NET\Framework\" & asmLoad.GetType.Assembly.ImageRuntimeVersion & "\" & asmLoad.FileName.Split(","c)(0).Trim & ".dll"
+                        Dim sPlugInPath As String = Application.StartupPath & "\Plugins\" & asmLoad.FileName.Split(","c)(0).Trim & ".dll"
 
                         ' The copy is offered only when the framework file exists, no plug-in copy
                         ' exists yet, and the user answers Yes. A copy made this way takes effect
@@ -491,7 +491,10 @@ Partial Public Class frmEditProducts
                         LogError.Write(asmLoad, asmLoad.Message)
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "OpenDesigner")
+                    Exit Sub
+                Finally
+                    odesigner.Dispose()
                 End Try
 
                 'Refresh math functions after the designer closes

@@ -1053,9 +1053,9 @@ Public Class frmContactEditGallanex
             Try
                 objDesigner.ShowDialog()
             Catch ex As System.IO.FileLoadException
-                If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim FileName2 As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                    Dim FileName As String = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                If ex.Message.StartsWith("Could not load file or assembly") Then
+                    Dim FileName2 As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName.Split(","c)(0).Trim & ".dll"
+                    Dim FileName As String = Application.StartupPath & "\Plugins\" & ex.FileName.Split(","c)(0).Trim & ".dll"
                     If File.Exists(FileName2) Then
                         If Not File.Exists(FileName) Then
                             'Msg is too big to fit on the screen.  so call it fails.
