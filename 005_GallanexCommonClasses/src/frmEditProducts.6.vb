@@ -247,7 +247,7 @@ Partial Public Class frmEditProducts
             If Me.CurrentLayoutFileExists(LayoutFileNameAndPath) Then
                 ' Pending edits are saved before the controls are destroyed. Only the file name,
                 ' not the path, is stored as the current layout.
-                Me.SaveChanges()
+                If Not Me.SaveChanges() Then Exit Sub
                 Me.Preferences_Entity.SetValue("Current.Product.LayoutFile", JustFileName(LayoutFileNameAndPath))
 
                 Cursor.Current = Cursors.WaitCursor
@@ -257,8 +257,8 @@ Partial Public Class frmEditProducts
                 ' pointing at a disposed control.
                 Me.UnBindControls()
 
-                For Each oControl As Control In Controls
-                    oControl.Dispose()
+                For i As Integer = Controls.Count - 1 To 0 Step -1
+                    Controls(i).Dispose()
                 Next
                 Controls.Clear()
 

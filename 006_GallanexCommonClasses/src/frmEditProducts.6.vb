@@ -347,17 +347,17 @@ Partial Public Class frmEditProducts
         Try
 
             If CurrentLayoutFileExists(LayoutFileNameAndPath) Then
-                ' The current record is saved before the controls are torn down. The result is
-                ' not checked, so the layout switch goes ahead either way.
-                SaveChanges()
+                ' The current record is saved before the controls are torn down. A failed save
+                ' keeps the current layout and the unsaved edits.
+                If Not SaveChanges() Then Exit Sub
                 ' Only the file name is stored in the preference, not the folder.
                 Preferences_Entity.SetValue("Current.Product.LayoutFile", Gallanex.Common.Utilities.Computer.JustFileName(LayoutFileNameAndPath))
                 Cursor.Current = Cursors.WaitCursor
                 CurrentLayoutFileName = LayoutFileNameAndPath
                 ' Bindings are removed before the controls they point at are disposed.
                 UnBindControls()
-                For Each pControl As Control In Me.Controls
-                    pControl.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
                 Me.Controls.Clear()
 
