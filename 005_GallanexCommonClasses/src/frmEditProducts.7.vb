@@ -67,7 +67,7 @@ Partial Public Class frmEditProducts
                 ' A failed division such as x / 0 produces NaN or Infinity. Its text form is
                 ' replaced by "0" so the numeric conversions below do not throw. Only exact
                 ' matches, ignoring case, are replaced.
-                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Then
+                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Or objResults.ToString.ToUpper = "-Infinity".ToUpper Then
                     objResults = "0"
                 End If
             End If
@@ -77,10 +77,9 @@ Partial Public Class frmEditProducts
                       FieldDataType.DecimalCurrencyHigh, FieldDataType.DecimalRate, FieldDataType.Text, FieldDataType.RTF
 
                     Try
-                        ' A result of numeric 0, an empty string or False compares equal to
-                        ' Nothing here, so it takes the Else branch. For these text and decimal
-                        ' types, a zero result therefore clears the field instead of writing "0".
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        ' Only a result of Nothing takes the Else branch and clears the field.
+                        ' For these text and decimal types, a zero result is written as "0".
+                        If isTxtExpressionGood And objResults IsNot Nothing Then
                             Dim sTempResult As String = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 sTempResult = objResults.ToString
@@ -297,9 +296,10 @@ Partial Public Class frmEditProducts
 
             End Select
         Catch ex10 As Exception
-            ' The error is only logged, with no message to the user. The function still returns
-            ' whatever cfd held when the exception occurred.
+            ' The error is only logged, with no message to the user. The function returns
+            ' Nothing so the caller knows the field was not updated.
             LogError.Write(ex10, "UpdateMathFieldResults")
+            Return Nothing
 
         End Try
         ' Field types not listed above also reach this line and return the descriptor, although

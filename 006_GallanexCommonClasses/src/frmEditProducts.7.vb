@@ -183,25 +183,23 @@ Partial Public Class frmEditProducts
             End If
 
             If objResults IsNot Nothing Then
-                ' NaN and Infinity results are replaced by the string "0" before conversion,
-                ' matching case-insensitively.
-                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Then objResults = "0"
+                ' NaN, Infinity and -Infinity results are replaced by the string "0" before
+                ' conversion, matching case-insensitively.
+                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Or objResults.ToString.ToUpper = "-Infinity".ToUpper Then objResults = "0"
             End If
 
             Select Case oField.ACTFieldType
-                ' These type codes are written as text. An empty result clears the field to
-                ' Nothing.
+                ' These type codes are written as text. A result of Nothing clears the field.
                 Case CType(1, Act.Framework.Database.FieldDataType), CType(2, Act.Framework.Database.FieldDataType), CType(3, Act.Framework.Database.FieldDataType), CType(4, Act.Framework.Database.FieldDataType), CType(5, Act.Framework.Database.FieldDataType), CType(6, Act.Framework.Database.FieldDataType), CType(16, Act.Framework.Database.FieldDataType), CType(17, Act.Framework.Database.FieldDataType)
                     Try
-                        ' In VB comparison Nothing takes the default of the other operand, so
-                        ' an empty string, a zero or False counts as no result here. Both
-                        ' sides of And are always evaluated.
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        ' Only a result of Nothing counts as no result here, so a zero is
+                        ' written as "0". Both sides of And are always evaluated.
+                        If isTxtExpressionGood And objResults IsNot Nothing Then
                             Dim strValue As String = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 strValue = objResults.ToString
                             Else
-                                strValue = DirectCast(objResults, String)
+                                strValue = CStr(objResults)
                             End If
                             SetValue(Me, strField, strValue)
                         Else
@@ -340,7 +338,9 @@ Partial Public Class frmEditProducts
             End Select
         Catch ex As Exception
             ' Errors outside the per-type handlers are only logged, never shown to the user.
+            ' Nothing tells the caller that the field was not updated.
             Gallanex.Common.Utilities.LogError.Write(ex, "UpdateMathFieldResults")
+            Return Nothing
         End Try
         ' Type codes not listed above reach here without a write and still return the
         ' descriptor.
