@@ -166,6 +166,9 @@ Public Class frmEntityDefineUserSecurity
 
 
             Me.ComboBox1.SelectedIndex = 0
+            If Me.GridEX1.GetRow IsNot Nothing Then
+                Me.ComboBox1.SelectedItem = Me.GridEX1.GetRow.DataRow.item("Access")
+            End If
             ' Reattach only after the default selection is set, so loading never counts as a user
             ' edit.
             AddHandler Me.ComboBox1.SelectedValueChanged, AddressOf ComboBox1_SelectedValueChanged
@@ -183,7 +186,7 @@ Public Class frmEntityDefineUserSecurity
         Try
 
             ApplySecurityChanges()
-            ' ApplySecurityChanges logs its own errors, so the form closes even when saving fails.
+            ' ApplySecurityChanges reports and rethrows save errors, so the form stays open when saving fails.
             Me.Close()
 
 
@@ -260,6 +263,8 @@ Public Class frmEntityDefineUserSecurity
 
         Catch ex As Exception
             LogError.Write(ex, "ApplySecurityChanges")
+            System.Windows.Forms.MessageBox.Show("The access changes could not be saved: " & ex.Message, Me.Text)
+            Throw
         End Try
     End Sub
 

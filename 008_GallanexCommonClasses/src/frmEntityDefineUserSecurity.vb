@@ -152,11 +152,15 @@ Public Class frmEntityDefineUserSecurity
 
             End If
 
-            ' Index 0 is "Full Access", following the item order set in the designer.
+            ' Index 0 is "Full Access", following the item order set in the designer; the combo
+            ' then shows the current row's access.
             ComboBox1.SelectedIndex = 0
+            If Me.GridEX1.GetRow IsNot Nothing Then
+                ComboBox1.SelectedItem = Me.GridEX1.GetRow().DataRow.item("Access")
+            End If
 
-            ' Attached only after SelectedIndex is set above, so the default "Full Access" choice
-            ' does not overwrite the Access cell of whatever row is current when the grid loads.
+            ' Attached only after the selection is set above, so loading does not overwrite the
+            ' Access cell of whatever row is current when the grid loads.
             AddHandler ComboBox1.SelectedValueChanged, AddressOf ComboBox1_SelectedValueChanged
 
         Catch ex As Exception
@@ -169,8 +173,8 @@ Public Class frmEntityDefineUserSecurity
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
 
-            ' ApplySecurityChanges logs its own errors instead of throwing, so the form closes
-            ' even when saving fails.
+            ' ApplySecurityChanges reports and rethrows save errors, so the form stays open when
+            ' saving fails.
             ApplySecurityChanges()
             Me.Close()
 
@@ -253,6 +257,8 @@ Public Class frmEntityDefineUserSecurity
 
         Catch ex As Exception
             LogError.Write(ex, "ApplySecurityChanges")
+            MessageBox.Show("The access changes could not be saved: " & ex.Message, Me.Text)
+            Throw
         End Try
     End Sub
 
