@@ -82,9 +82,9 @@ Public Class frmEntitySelect
 
     Private Sub GridEXViews_DoubleClick(sender As Object, e As EventArgs) Handles GridEXViews.DoubleClick
         Try
-            ' The dialog closes with OK only when the required-field check passes; otherwise it
-            ' stays open.
-            If Classes.DataSchema.CheckForRequiredFields(Me.HostFramework, frmEntitySelect._CustomTableName, True) Then
+            ' The dialog closes with OK only when a row is selected and the required-field check
+            ' passes; otherwise it stays open.
+            If Me.GridEXViews.SelectedItems.Count > 0 AndAlso Classes.DataSchema.CheckForRequiredFields(Me.HostFramework, frmEntitySelect._CustomTableName, True) Then
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
             End If

@@ -67,9 +67,8 @@ Public Class frmEntitySelect
     Private Sub GridEXViews_DoubleClick(sender As Object, e As System.EventArgs) Handles GridEXViews.DoubleClick
         Try
 
-            ' The dialog stays open unless the required-field check passes; double-click works
-            ' even while OK is disabled.
-            If DataSchema.CheckForRequiredFields(Me.HostFramework, _CustomTableName, True) Then
+            ' The dialog stays open unless a row is selected and the required-field check passes.
+            If GridEXViews.SelectedItems.Count > 0 AndAlso DataSchema.CheckForRequiredFields(Me.HostFramework, _CustomTableName, True) Then
 
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()

@@ -79,7 +79,7 @@ Public Class frmEntitySelect
     Private Sub GridEXViews_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEXViews.DoubleClick
         Try
             'See if any required fields exist
-            If DataSchema.CheckForRequiredFields(Me.HostFramework, _CustomTableName, True) Then
+            If Me.GridEXViews.SelectedItems.Count > 0 AndAlso DataSchema.CheckForRequiredFields(Me.HostFramework, _CustomTableName, True) Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             End If

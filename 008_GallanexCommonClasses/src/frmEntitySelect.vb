@@ -69,9 +69,9 @@ Public Class frmEntitySelect
 
 	Private Sub GridEXViews_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEXViews.DoubleClick
 		Try
-			' The dialog closes with OK only when the required-field check passes; otherwise it
-			' stays open on the same selection.
-			If DataSchema.CheckForRequiredFields(HostFramework, _CustomTableName, True) Then
+			' The dialog closes with OK only when a row is selected and the required-field check
+			' passes; otherwise it stays open on the same selection.
+			If GridEXViews.SelectedItems.Count > 0 AndAlso DataSchema.CheckForRequiredFields(HostFramework, _CustomTableName, True) Then
 				DialogResult = DialogResult.OK
 				Me.Close()
 			End If
