@@ -63,7 +63,8 @@ Public Class frmEntitySettingsExport
                Me.chkfileTypeMATH.Checked = False And _
                Me.chkfileTypeRULE.Checked = False And _
                Me.chkfileTypeTOOL.Checked = False And _
-               Me.chkfileTypeTPL.Checked = False Then
+               Me.chkfileTypeTPL.Checked = False And _
+               Me.chkfileTypePICKLISTS.Checked = False Then
                 MessageBox.Show("You must select at least one 'Settings Option'.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -76,9 +77,9 @@ Public Class frmEntitySettingsExport
             End If
 
             If Me.chkPassWordProtectFile.CheckState = CheckState.Checked Then
-                ' Both entries are trimmed before they are compared, so entries that differ only
-                ' by leading or trailing spaces pass this check.
-                If Me.txtPassword1.Text.Trim <> Me.txtPassword2.Text.Trim Then
+                ' Both entries are compared as typed, so entries that differ only by leading or
+                ' trailing spaces fail this check.
+                If Me.txtPassword1.Text <> Me.txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.txtPassword1.Focus()
                     Exit Sub
@@ -102,7 +103,7 @@ Public Class frmEntitySettingsExport
                                                              oTables, _
                                                              Me.Preferences.PreferenceFolderShared, _
                                                              oFileDLG.FileName, _
-                                                             Me.txtPassword1.Text, _
+                                                             If(Me.chkPassWordProtectFile.Checked, Me.txtPassword1.Text, ""), _
                                                              Me.chkfileTypeDTB.Checked, _
                                                              Me.chkfileTypeDLY.Checked, _
                                                              Me.chkfileTypeLAY.Checked, _

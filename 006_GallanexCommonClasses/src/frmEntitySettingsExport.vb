@@ -64,7 +64,7 @@ Public Class frmEntitySettingsExport
             If Me.chkfileTypeDLY.Checked = False And Me.chkfileTypeDOC.Checked = False And _
                Me.chkfileTypeRTF.Checked = False And Me.chkfileTypeDTB.Checked = False And _
                Me.chkfileTypeLAY.Checked = False And Me.chkfileTypeMATH.Checked = False And Me.chkfileTypeRULE.Checked = False And _
-               Me.chkfileTypeTOOL.Checked = False And Me.chkfileTypeTPL.Checked = False Then
+               Me.chkfileTypeTOOL.Checked = False And Me.chkfileTypeTPL.Checked = False And Me.chkfileTypePICKLISTS.Checked = False Then
                 MessageBox.Show("You must select at least one 'Settings Option'.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return
             End If
@@ -76,9 +76,9 @@ Public Class frmEntitySettingsExport
 
             'Password validation
             If Me.chkPassWordProtectFile.CheckState = CheckState.Checked Then 'Trying to password protect the file
-                ' The match is on trimmed text, so entries that differ only in leading or trailing
-                ' spaces pass, and so do two empty boxes.
-                If Me.txtPassword1.Text.Trim <> Me.txtPassword2.Text.Trim Then
+                ' The match is on the text as typed, so entries that differ only in leading or
+                ' trailing spaces fail; two empty boxes pass.
+                If Me.txtPassword1.Text <> Me.txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.txtPassword1.Focus()
                     Return
@@ -100,7 +100,7 @@ Public Class frmEntitySettingsExport
                     Tables.Add(oCustomEntityDescriptor.Name)
                 Next
 
-                Dim ExportResult As Boolean = CustomSubEntity.ExportCustomTableSettings(Me.HostFramework, Tables, Me.Preferences.PreferenceFolderShared, SaveFileDialog.FileName, Me.txtPassword1.Text, chkfileTypeDTB.Checked, chkfileTypeDLY.Checked, chkfileTypeLAY.Checked, chkfileTypeRULE.Checked, chkfileTypeMATH.Checked, chkfileTypeDOC.Checked, chkfileTypeRTF.Checked, chkfileTypeTPL.Checked, chkfileTypeTOOL.Checked, chkfileTypePICKLISTS.Checked)
+                Dim ExportResult As Boolean = CustomSubEntity.ExportCustomTableSettings(Me.HostFramework, Tables, Me.Preferences.PreferenceFolderShared, SaveFileDialog.FileName, If(Me.chkPassWordProtectFile.Checked, Me.txtPassword1.Text, ""), chkfileTypeDTB.Checked, chkfileTypeDLY.Checked, chkfileTypeLAY.Checked, chkfileTypeRULE.Checked, chkfileTypeMATH.Checked, chkfileTypeDOC.Checked, chkfileTypeRTF.Checked, chkfileTypeTPL.Checked, chkfileTypeTOOL.Checked, chkfileTypePICKLISTS.Checked)
 
                 ' A False result shows nothing here and leaves the dialog open.
                 If ExportResult = True Then 'File created successfully

@@ -92,7 +92,7 @@ Public Class frmEntitySettingsExport
             End If
 
             If chkPassWordProtectFile.CheckState = CheckState.Checked Then
-                If txtPassword1.Text.Trim <> txtPassword2.Text.Trim Then
+                If txtPassword1.Text <> txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     txtPassword1.Focus()
                     Exit Sub
@@ -117,7 +117,7 @@ Public Class frmEntitySettingsExport
                                                     SelectedEntityList, _
                                                     Me.Preferences.PreferenceFolderShared, _
                                                     SaveFileDialog.FileName, _
-                                                    Me.txtPassword1.Text, _
+                                                    If(Me.chkPassWordProtectFile.Checked, Me.txtPassword1.Text, ""), _
                                                     chkfileTypeDTB.Checked, _
                                                     chkfileTypeDLY.Checked, _
                                                     chkfileTypeLAY.Checked, _

@@ -60,9 +60,9 @@ Public Class frmEntitySettingsExport
 				Exit Sub
 			End If
 
-			' Both entries are trimmed before comparing, so they may differ only in leading or
-			' trailing spaces.
-			If Me.chkPassWordProtectFile.CheckState = CheckState.Checked AndAlso Me.txtPassword1.Text.Trim() <> Me.txtPassword2.Text.Trim() Then
+			' Both entries are compared as typed, so entries that differ only in leading or
+			' trailing spaces do not match.
+			If Me.chkPassWordProtectFile.CheckState = CheckState.Checked AndAlso Me.txtPassword1.Text <> Me.txtPassword2.Text Then
 				MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Me.txtPassword1.Focus()
 				Exit Sub
@@ -83,7 +83,7 @@ Public Class frmEntitySettingsExport
                     customEntityDescriptors.Add(customEntityDescriptor.Name)
                 Next
 
-                If CustomSubEntity.ExportCustomTableSettings(Me.HostFramework, customEntityDescriptors, Me.Preferences.PreferenceFolderShared, saveFileDialog.FileName, Me.txtPassword1.Text, Me.chkfileTypeDTB.Checked, Me.chkfileTypeDLY.Checked, Me.chkfileTypeLAY.Checked, Me.chkfileTypeRULE.Checked, Me.chkfileTypeMATH.Checked, Me.chkfileTypeDOC.Checked, Me.chkfileTypeRTF.Checked, Me.chkfileTypeTPL.Checked, Me.chkfileTypeTOOL.Checked, Me.chkfileTypePICKLISTS.Checked) Then
+                If CustomSubEntity.ExportCustomTableSettings(Me.HostFramework, customEntityDescriptors, Me.Preferences.PreferenceFolderShared, saveFileDialog.FileName, If(Me.chkPassWordProtectFile.Checked, Me.txtPassword1.Text, ""), Me.chkfileTypeDTB.Checked, Me.chkfileTypeDLY.Checked, Me.chkfileTypeLAY.Checked, Me.chkfileTypeRULE.Checked, Me.chkfileTypeMATH.Checked, Me.chkfileTypeDOC.Checked, Me.chkfileTypeRTF.Checked, Me.chkfileTypeTPL.Checked, Me.chkfileTypeTOOL.Checked, Me.chkfileTypePICKLISTS.Checked) Then
                     ' A true result alone is not treated as success. The file must also exist at
                     ' the chosen path.
                     If System.IO.File.Exists(saveFileDialog.FileName) Then
