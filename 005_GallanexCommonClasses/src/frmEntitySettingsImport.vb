@@ -58,6 +58,7 @@ Public Class frmEntitySettingsImport : Inherits CustomControls.FormGallanex
             (Not Me.chkfileTypeRULE.Checked) And
             (Not Me.chkfileTypeTOOL.Checked) And
             (Not Me.chkfileTypePICKLISTS.Checked) And
+            (Not Me.chkfileTypeRTF.Checked) And
             (Not Me.chkfileTypeTPL.Checked) Then
         MessageBox.Show("You must select at least one 'Settings Option'.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Return
@@ -225,12 +226,13 @@ Public Class frmEntitySettingsImport : Inherits CustomControls.FormGallanex
         End Try
         If badPassword Then
           Try
-            Dim dialog As New frmEntitySettingsPassword
-            ' If the password dialog is cancelled, the read is still retried with the previous
-            ' password.
-            If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-              Me.Password = dialog.getPassword
-            End If
+            Using dialog As New frmEntitySettingsPassword
+              ' If the password dialog is cancelled, the read is still retried with the previous
+              ' password.
+              If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Me.Password = dialog.getPassword
+              End If
+            End Using
             [imports] = CustomSubEntity.GetCustomTableNamesFromSettingsZip(Me.HostFramework, Me.Preferences.PreferenceFolderShared, Me.ZipFileNameAndPath, Me.Password)
           Catch ex As Exception
             ' Clearing the path makes the file check in btnOK_Click refuse the import, even though

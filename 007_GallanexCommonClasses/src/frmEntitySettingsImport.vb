@@ -265,12 +265,13 @@ Public Class frmEntitySettingsImport
 
                 If Conversion Then
                     Try
-                        Dim ofrm As New frmEntitySettingsPassword
-                        ' If the password dialog is cancelled, the earlier password is kept and
-                        ' the read is retried anyway. A failure lands in the catch below.
-                        If ofrm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                            Password = ofrm.getPassword
-                        End If
+                        Using ofrm As New frmEntitySettingsPassword
+                            ' If the password dialog is cancelled, the earlier password is kept and
+                            ' the read is retried anyway. A failure lands in the catch below.
+                            If ofrm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                                Password = ofrm.getPassword
+                            End If
+                        End Using
 
                         owmcustomtables = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, Password)
                     Catch exx As Exception

@@ -55,7 +55,7 @@ Public Class frmEntitySettingsImport
                 Exit Sub
             End If
 
-            If chkfileTypeDLY.Checked = False And chkfileTypeDOC.Checked = False And chkfileTypeDTB.Checked = False And chkfileTypeLAY.Checked = False And chkfileTypeMATH.Checked = False And chkfileTypeRULE.Checked = False And chkfileTypeTOOL.Checked = False And chkfileTypePICKLISTS.Checked = False And chkfileTypeTPL.Checked = False Then
+            If chkfileTypeDLY.Checked = False And chkfileTypeDOC.Checked = False And chkfileTypeDTB.Checked = False And chkfileTypeLAY.Checked = False And chkfileTypeMATH.Checked = False And chkfileTypeRULE.Checked = False And chkfileTypeTOOL.Checked = False And chkfileTypePICKLISTS.Checked = False And chkfileTypeRTF.Checked = False And chkfileTypeTPL.Checked = False Then
                 MessageBox.Show("You must select at least one 'Settings Option'.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -218,12 +218,13 @@ Public Class frmEntitySettingsImport
                 End Try
                 If needPassword = True Then
                     Try
-                        Dim frm As New frmEntitySettingsPassword
-                        ' If the password dialog is cancelled, Password stays as it was, so the
-                        ' retry below normally throws and the path is cleared.
-                        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                            Password = frm.getPassword
-                        End If
+                        Using frm As New frmEntitySettingsPassword
+                            ' If the password dialog is cancelled, Password stays as it was, so the
+                            ' retry below normally throws and the path is cleared.
+                            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                                Password = frm.getPassword
+                            End If
+                        End Using
                         customTableNames = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, Password)
                     Catch ex As Exception
                         ' Clearing the path makes GoodZip False and makes the OK click report a
