@@ -68,8 +68,9 @@ Public Class frmEntitySettingsSyncUpdate
 
 
         Catch ex As Exception
-            ' Exceptions are only logged, so the user sees no message and the dialog stays open.
+            ' Exceptions are logged and reported to the user, and the dialog stays open.
             LogError.Write(ex, "btnOK_Click")
+            MessageBox.Show("Error updating file: " & RemoteZipFileName & vbCrLf & ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -42,8 +42,9 @@ Public Class frmEntitySettingsSyncUpdate
                 End If
             End If
         Catch ex As Exception
-            ' Errors are only logged; the user sees no message and the dialog stays open.
+            ' Errors are logged and reported to the user, and the dialog stays open.
             Gallanex.Common.Utilities.LogError.Write(ex, "btnOK_Click")
+            MessageBox.Show("Error updating file: " & RemoteZipFileName & vbCrLf & ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class

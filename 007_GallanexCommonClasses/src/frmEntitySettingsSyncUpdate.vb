@@ -72,9 +72,10 @@ Public Class frmEntitySettingsSyncUpdate
 
 
         Catch ex As Exception
-            ' Any failure, such as a missing Backup folder, is only logged; the dialog stays open
-            ' with no message.
+            ' Any failure, such as a missing Backup folder, is logged and reported; the dialog
+            ' stays open.
             LogError.Write(ex, "btnOK_Click")
+            MessageBox.Show("Error updating file: " & Me.RemoteZipFileName & vbCrLf & ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub

@@ -56,8 +56,9 @@ Public Class frmEntitySettingsSyncUpdate
                 MessageBox.Show("You do not have privileges to make changes to the database.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         Catch ex As Exception
-            ' Errors are only logged. No message is shown and the dialog stays open.
+            ' Errors are logged and reported to the user, and the dialog stays open.
             Utilities.LogError.Write(ex, "btnOK_Click")
+            MessageBox.Show("Error updating file: " & RemoteZipFileName & vbCrLf & ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class
