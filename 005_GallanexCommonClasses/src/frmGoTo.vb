@@ -286,7 +286,7 @@ Public Class frmGoTo
             Dim strSQL As String = String.Concat("SELECT [", customEntityDescriptor.Name, "].[", customEntityDescriptor.Name.Replace(" ", ""), "ID] FROM [", customEntityDescriptor.Name, "] WHERE [", customEntityFieldDescriptor.Alias, "] LIKE '%", txtLookupValue.Text.Replace("'", "''"), "%'")
             Dim GuidList As ArrayList = Nothing
             GuidList = Gallanex.Common.Data.SQL.getSQLGuids(HostFramework, GallanexEnumorators.EntityDataMode.LinkRecordsOnly, strSQL, -1)
-            Dim GuidArray(GuidList.Count) As Guid
+            Dim GuidArray(GuidList.Count - 1) As Guid
 
             Dim m As Integer = 0
             For Each item As Guid In GuidList
