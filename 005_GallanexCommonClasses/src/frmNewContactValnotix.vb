@@ -145,8 +145,9 @@ Public Class frmNewContactValnotix
                 End If
             End If
         Catch ex As Exception
-            ' Errors from any step are logged, and the dialog stays open with its input.
+            ' Errors from any step are logged and shown, and the dialog stays open with its input.
             LogError.Write(ex, "btnCreateContact_Click")
+            MessageBox.Show(ex.Message, "New Contact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -174,6 +175,7 @@ Public Class frmNewContactValnotix
 
         Catch ex As Exception
             LogError.Write(ex, "CreateWorkExperience")
+            MessageBox.Show("Work experience could not be saved: " & ex.Message, "New Contact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -264,13 +266,10 @@ Public Class frmNewContactValnotix
         Try
             'Create the criteria to lookup Entities
             Dim ContactCrit(0) As Criteria
-            ' A blank name is not searched as blank. It matches any contact whose full name is not
-            ' blank, so the first such contact is returned and the caller takes the
-            ' existing-contact path.
+            ' A blank name names no existing contact, so nothing is returned and the caller
+            ' creates a new contact.
             If strName.Trim = "" Then
-                ContactCrit(0) = New Criteria(LogicalOperator.Or, _
-                                                0, 0, gHostFramework.Lookups.GetCriteriaColumn(field), _
-                                                OperatorEnum.IsNotBlank, ValueEnum.NotApplicable)
+                Return Nothing
             Else
                 ContactCrit(0) = New Criteria(LogicalOperator.Or, _
                                               0, 0, gHostFramework.Lookups.GetCriteriaColumn(field), _
@@ -299,9 +298,9 @@ Public Class frmNewContactValnotix
             End If
         Catch ex As Exception
             LogError.Write(ex, "GetContactByFullName")
+            Throw
         End Try
-        ' Reached only after an exception. The caller then treats the name as unused and creates a
-        ' new contact.
+        ' Not reached; an exception is logged and passed on to the caller.
         Return Nothing
     End Function
 End Class

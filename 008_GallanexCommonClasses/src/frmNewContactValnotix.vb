@@ -148,6 +148,7 @@ Public Class frmNewContactValnotix
 
         Catch ex As Exception
             LogError.Write(ex, "btnCreateContact_Click")
+            MessageBox.Show(ex.Message, "New Contact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -172,6 +173,7 @@ Public Class frmNewContactValnotix
 
         Catch ex As Exception
             LogError.Write(ex, "CreateWorkExperience")
+            MessageBox.Show("Work experience could not be saved: " & ex.Message, "New Contact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -261,10 +263,10 @@ Public Class frmNewContactValnotix
             Dim cLookup As ContactLookup
             Dim criteria(0) As Criteria
 
-            ' A blank name searches for any contact with a full name, so the first existing
-            ' contact is returned and the caller takes the "contact exists" path.
+            ' A blank name names no existing contact, so nothing is returned and the caller
+            ' creates a new contact.
             If strName.Trim = "" Then
-                criteria(0) = New Criteria(LogicalOperator.And, 0, 0, gHostFramework.Lookups.GetCriteriaColumn(field), OperatorEnum.IsNotNull, ValueEnum.None)
+                Return Nothing
             Else
                 ' This is a substring match, so "Ann" also finds "Joanne". Only the first match is
                 ' returned.
@@ -280,8 +282,7 @@ Public Class frmNewContactValnotix
             cLookup = Nothing
             criteria = Nothing
 
-            ' An empty result gives Nothing. An exception also falls through to Nothing, and the
-            ' caller then treats the name as a new contact.
+            ' An empty result gives Nothing. An exception is logged and passed on to the caller.
             If cl.Count = 0 Then
                 Return Nothing
             Else
@@ -290,6 +291,7 @@ Public Class frmNewContactValnotix
 
         Catch ex As Exception
             LogError.Write(ex, "GetContactByFullName")
+            Throw
         End Try
     End Function
 
