@@ -36,7 +36,7 @@ Public Class frmOppToCustomTable
     ''' </summary>
     Const AttachContacts As String = "Attach Contacts"
     Const AttachCompanies As String = "Attach Companies"
-    Const AttachGroups As String = "Attach Contacts"
+    Const AttachGroups As String = "Attach Groups"
     Const CopyProducts As String = "Copy Products"
     Const OppTable As String = "Opportunity Table"
     Const ProTable As String = "Product Table"
@@ -231,7 +231,7 @@ Public Class frmOppToCustomTable
                 ' A combo cell value must be one of its items or the grid raises DataError, so
                 ' anything not in the list falls back to "".
                 If MyComboCell.Items.Contains(df.DisplayName) Then
-                    MyComboCell.Value = df.ColumnName
+                    MyComboCell.Value = df.DisplayName
                 Else
                     MyComboCell.Value = ""
                 End If
@@ -813,9 +813,9 @@ Public Class frmOppToCustomTable
 
             If cbxGroups.Checked = True Then
                 'insert or update Include Items line
-                PreferencesDuplicate.SetValue(AttachContacts, _True)
+                PreferencesDuplicate.SetValue(AttachGroups, _True)
             Else
-                PreferencesDuplicate.SetValue(AttachContacts, _False)
+                PreferencesDuplicate.SetValue(AttachGroups, _False)
             End If
 
             If cbxProductCopy.Checked = True Then

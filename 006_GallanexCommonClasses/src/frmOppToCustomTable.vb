@@ -45,7 +45,7 @@ Public Class frmOppToCustomTable
 
     Const AttachContacts As String = "Attach Contacts"
     Const AttachCompanies As String = "Attach Companies"
-    Const AttachGroups As String = "Attach Contacts"
+    Const AttachGroups As String = "Attach Groups"
     Const CopyProducts As String = "Copy Products"
     Const OppTable As String = "Opportunity Table"
     Const ProTable As String = "Product Table"
@@ -237,7 +237,7 @@ Public Class frmOppToCustomTable
                 dgvCellUF.FlatStyle = FlatStyle.Flat
                 dgvCellUF = CType(Me.gDgvOppTableFields.Clone(), DataGridViewComboBoxCell)
                 If dgvCellUF.Items.Contains(Field.DisplayName) Then
-                    dgvCellUF.Value = Field.ColumnName
+                    dgvCellUF.Value = Field.DisplayName
                 Else
                     dgvCellUF.Value = ""
                 End If
@@ -800,9 +800,9 @@ Public Class frmOppToCustomTable
 
             '----- Attach to Group
             If cbxGroups.Checked Then
-                Me.PreferencesDuplicate.SetValue(AttachContacts, _True)
+                Me.PreferencesDuplicate.SetValue(AttachGroups, _True)
             Else
-                Me.PreferencesDuplicate.SetValue(AttachContacts, _False)
+                Me.PreferencesDuplicate.SetValue(AttachGroups, _False)
             End If
 
             '----- Copy Products
