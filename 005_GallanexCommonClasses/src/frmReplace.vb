@@ -196,6 +196,7 @@ Public Class frmReplace
                     Return Me.NumericEditBox.Value
 
                 Case FieldDataType.Date, FieldDataType.DateTime
+                    Return Me.dtDate.Value
 
                 Case FieldDataType.Int
 
@@ -237,15 +238,20 @@ Public Class frmReplace
 
             Me.FieldDescriptor = DirectCast(DirectCast(sender, ComboBox).SelectedItem, CustomEntityFieldDescriptor)
 
-            ' Needs _EntityManager. Any exception here is logged by the Catch and the dialog stays
-            ' open.
-            Dim oEntity As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me._EntityManager.ManagedEntity.Name)
+            ' Uses _EntityManager when there is one. Any exception here is logged by the Catch and
+            ' the dialog stays open.
+            Dim oEntity As CustomEntityDescriptor = Nothing
+            If Me._EntityManager IsNot Nothing Then
+                oEntity = CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me._EntityManager.ManagedEntity.Name)
+            End If
             Select Case Me.FieldDescriptor.ACTFieldType
 
                 Case FieldDataType.DateUnknown
                     Me.dtDate.Visible = True
 
                 Case FieldDataType.Currency
+                    Me.txtText.Visible = True
+                    Me.txtText.Mask = ""
 
                 Case FieldDataType.String, FieldDataType.ANSIString, FieldDataType.AnsiText, _
                     FieldDataType.Text, FieldDataType.MemoText, FieldDataType.HyperLink, FieldDataType.Percentage
@@ -308,6 +314,7 @@ Public Class frmReplace
                     Call Gallanex.Common.Classes.CustomControls.SetAttributes.ck(Me.HostFramework, txtText, Me.FieldDescriptor, Me._EntityManager, oEntity)
 
                 Case FieldDataType.Date, FieldDataType.DateTime
+                    Me.dtDate.Visible = True
 
                 Case FieldDataType.Int
 

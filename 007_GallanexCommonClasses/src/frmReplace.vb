@@ -38,8 +38,8 @@ Public Class frmReplace
                     Else
                         Return cboDropDown.Text
                     End If
-                Case FieldDataType.Date : Return dtDate.Value
-                Case FieldDataType.Duration : Return Convert.ToDecimal(txtText.Text)
+                Case FieldDataType.Date, FieldDataType.DateTime : Return dtDate.Value
+                Case FieldDataType.Duration, FieldDataType.Currency : Return Convert.ToDecimal(txtText.Text)
                 Case FieldDataType.Decimal1 : Return NumericEditBox.Value
                 Case FieldDataType.Decimal2 : Return dtDate.Value
                 Case FieldDataType.Decimal3
@@ -129,9 +129,11 @@ Public Class frmReplace
         FieldDescriptor = CType(CType(sender, ComboBox).SelectedItem, CustomEntityFieldDescriptor)
 
         Select Case CType(CType(Me.FieldDescriptor, CustomEntityFieldDescriptor).ACTFieldType, FieldDataType)
-            Case FieldDataType.Date
+            Case FieldDataType.Date, FieldDataType.DateTime
                 Me.dtDate.Visible = True
-            Case FieldDataType.Duration
+            Case FieldDataType.Duration, FieldDataType.Currency
+                Me.txtText.Visible = True
+                Me.txtText.Mask = ""
             Case FieldDataType.AutoIncrement, FieldDataType.CharacterLarge, FieldDataType.CharacterMedium, FieldDataType.CharacterSmall, FieldDataType.EncryptedString, FieldDataType.Hyperlink, FieldDataType.Equation
                 'If this field is a pick list use the pick list value.
                 If (Me.HostFramework.PickLists.GetPickList(FieldDescriptor) Is Nothing) Then
