@@ -80,16 +80,21 @@ Public Class frmSelectEntityAndSubItem
             uiBtnOK.Enabled = True
             ' An empty name adds no view, so any view already shown stays in place.
             If cEntityName <> String.Empty Then
+                If usrViewGeneric IsNot Nothing Then
+                    pnlView.Controls.Remove(usrViewGeneric)
+                    usrViewGeneric.Dispose()
+                End If
                 usrViewGeneric = New usrViewGeneric(HostApplication, HostFramework, Nothing, EntityViewMode.SelectWithButtons,
                                                         EntityTabMode.All, -1, ACTData.ACTTableName.TBL_CUSTOM,
                                                         cEntityName, DirectCast(Preferences, Preferences_Impact), True, String.Empty, String.Empty, "AttachTO_" & cEntityName, HostApplicationType.WindowsCWF)
-                ' Each call adds a new view to pnlView, and BringToFront keeps the newest on top.
+                ' Each call replaces the view in pnlView, and BringToFront keeps it on top.
                 pnlView.Controls.Add(usrViewGeneric)
                 usrViewGeneric.RefreshFirstTime()
                 usrViewGeneric.RefreshList(True)
                 usrViewGeneric.Dock = DockStyle.Fill
                 usrViewGeneric.BringToFront()
 
+                RemoveHandler Gallanex.Common.Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
                 AddHandler Gallanex.Common.Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
 
             End If
@@ -128,7 +133,21 @@ Public Class frmSelectEntityAndSubItem
     End Sub
 
     Private Sub chkShowCompleted_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowCompleted.CheckedChanged
-        RefreshSubItems(cboEntityNames.SelectedText)
+        RefreshSubItems(cboEntityNames.SelectedItem)
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        RemoveHandler Gallanex.Common.Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        MyBase.OnFormClosed(e)
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+        ' Shown again after a close: the double-click handler taken off at close is joined again.
+        If Visible AndAlso usrViewGeneric IsNot Nothing Then
+            RemoveHandler Gallanex.Common.Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+            AddHandler Gallanex.Common.Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        End If
+        MyBase.OnVisibleChanged(e)
     End Sub
 
     Private Sub uiBtnSelectColumns_Click(sender As Object, e As EventArgs) Handles uiBtnSelectColumns.Click

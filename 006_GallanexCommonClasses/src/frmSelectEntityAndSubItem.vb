@@ -97,6 +97,10 @@ Public Class frmSelectEntityAndSubItem
             ' The designer disables Attach until the first refresh runs.
             uiBtnOK.Enabled = True
             If cEntityName <> String.Empty Then
+                If usrViewGeneric IsNot Nothing Then
+                    Me.pnlView.Controls.Remove(usrViewGeneric)
+                    usrViewGeneric.Dispose()
+                End If
 
                 usrViewGeneric = New usrViewGeneric(HostApplication, HostFramework, Nothing, Utilities.GallanexEnumorators.EntityViewMode.All, Utilities.GallanexEnumorators.EntityTabMode.CustomEntity, CType(-1, Utilities.GallanexEnumorators.ComponentStyle), ACTData.ACTTableName.CustomEntity, cEntityName, CType(Preferences, Preferences_Impact), True, "", "", "AttachTO_" & cEntityName, GallanexEnumorators.HostApplicationType.ACT, ApplicationMode)
 
@@ -104,11 +108,11 @@ Public Class frmSelectEntityAndSubItem
                 usrViewGeneric.RefreshFirstTime()
                 usrViewGeneric.RefreshList(True)
                 usrViewGeneric.Dock = DockStyle.Fill
-                ' Each refresh adds a new view to pnlView; bringing it to front keeps the newest
-                ' one visible above earlier ones.
+                ' Each refresh replaces the view in pnlView; bringing it to front keeps it visible.
                 usrViewGeneric.BringToFront()
 
 
+                RemoveHandler usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
                 AddHandler usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
             End If
 
@@ -149,7 +153,21 @@ Public Class frmSelectEntityAndSubItem
     End Sub
 
     Private Sub chkShowCompleted_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkShowCompleted.CheckedChanged
-        RefreshSubItems(cboEntityNames.SelectedText)
+        RefreshSubItems(CStr(cboEntityNames.SelectedItem))
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        ' EventDoubleClicked is Shared: the closed form lets go of it, and is joined again if shown again.
+        RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        MyBase.OnFormClosed(e)
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+        If Visible AndAlso usrViewGeneric IsNot Nothing Then
+            RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+            AddHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        End If
+        MyBase.OnVisibleChanged(e)
     End Sub
 
     Private Sub uiBtnSelectColumns_Click(sender As System.Object, e As System.EventArgs) Handles uiBtnSelectColumns.Click

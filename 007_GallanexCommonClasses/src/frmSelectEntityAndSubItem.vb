@@ -72,6 +72,10 @@ Public Class frmSelectEntityAndSubItem
             ' In Visual Basic, Nothing compares equal to String.Empty, so an unselected combo also
             ' builds no view.
             If cEntityName <> String.Empty Then
+                If usrViewGeneric IsNot Nothing Then
+                    Me.pnlView.Controls.Remove(usrViewGeneric)
+                    usrViewGeneric.Dispose()
+                End If
                 usrViewGeneric = _
                     New Gallanex.Common.Views.usrViewGeneric(Me.HostApplication, _
                                     HostFramework:=Me.HostFramework, _
@@ -90,7 +94,7 @@ Public Class frmSelectEntityAndSubItem
 
                 Me.pnlView.Controls.Add(usrViewGeneric)
                 usrViewGeneric.Dock = DockStyle.Fill
-                ' Each refresh adds another view to pnlView, and the newest one is placed on top.
+                ' Each refresh replaces the view in pnlView, and it is placed on top.
                 usrViewGeneric.BringToFront()
             End If
         Catch ex As Exception
@@ -117,7 +121,7 @@ Public Class frmSelectEntityAndSubItem
     End Sub
 
     Private Sub chkShowCompleted_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkShowCompleted.CheckedChanged
-        Me.RefreshSubItems(cboEntityNames.SelectedText)
+        Me.RefreshSubItems(cboEntityNames.SelectedItem)
     End Sub
 
     Private Sub uiBtnSelectColumns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSelectColumns.Click

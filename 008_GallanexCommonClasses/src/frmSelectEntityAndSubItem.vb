@@ -71,6 +71,10 @@ Public Class frmSelectEntityAndSubItem : Inherits FormGallanex
             uiBtnOK.Enabled = True
             ' In VB, Nothing equals String.Empty here, so an empty selection builds no view.
             If Not cEntityName = String.Empty Then
+                If usrViewGeneric IsNot Nothing Then
+                    pnlView.Controls.Remove(usrViewGeneric)
+                    usrViewGeneric.Dispose()
+                End If
                 usrViewGeneric = New Gallanex.Common.Views.usrViewGeneric(Me.HostApplication, Me.HostFramework, Nothing, Utilities.GallanexEnumorators.EntityViewMode.EntitySelect, Utilities.GallanexEnumorators.EntityTabMode.AllDataTabs, Utilities.GallanexEnumorators.ComponentStyle.None, Gallanex.Common.Classes.ACTData.ACTTableName.CustomTableData, cEntityName, Preferences, True, String.Empty, String.Empty, "AttachTO_" & cEntityName, Utilities.GallanexEnumorators.HostApplicationType.ACT)
                 pnlView.Controls.Add(usrViewGeneric)
                 usrViewGeneric.RefreshFirstTime()
@@ -79,6 +83,7 @@ Public Class frmSelectEntityAndSubItem : Inherits FormGallanex
                 usrViewGeneric.BringToFront()
                 ' The event is shared, so a double-click on any usrViewGeneric reaches this
                 ' handler.
+                RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
                 AddHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
             End If
         Catch ex As Exception
@@ -116,7 +121,21 @@ Public Class frmSelectEntityAndSubItem : Inherits FormGallanex
     End Sub
 
     Private Sub chkShowCompleted_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkShowCompleted.CheckedChanged
-        RefreshSubItems(cboEntityNames.SelectedText)
+        RefreshSubItems(cboEntityNames.SelectedItem)
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        ' The closed form lets go of the shared event; it is joined again if the form is shown again.
+        RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        MyBase.OnFormClosed(e)
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+        If Visible AndAlso usrViewGeneric IsNot Nothing Then
+            RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+            AddHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+        End If
+        MyBase.OnVisibleChanged(e)
     End Sub
 
 #End Region
