@@ -96,6 +96,10 @@ Public Class frmSelectEntityAndSubItemBatch
       ' is passed.
       uiBtnAddSelected.Enabled = True
       If cEntityName <> String.Empty Then
+        If Me.usrViewGeneric1 IsNot Nothing Then
+          pnlView.Controls.Remove(Me.usrViewGeneric1)
+          Me.usrViewGeneric1.Dispose()
+        End If
 
         Me.usrViewGeneric1 = New usrViewGeneric(Me.HostApplication, HostFramework, Nothing, GallanexEnumorators.EntityViewMode.None, GallanexEnumorators.EntityTabMode.Hidden, Nothing, ACTData.ACTTableName.TBL_CUSTOM, cEntityName, Preferences, True, String.Empty, String.Empty, "AttachTO_" & cEntityName, GallanexEnumorators.HostApplicationType.Act)
         Me.usrViewGeneric1.Visible = True
@@ -105,8 +109,8 @@ Public Class frmSelectEntityAndSubItemBatch
 
         'Dock the register
         usrViewGeneric1.Dock = DockStyle.Fill
-        ' A new view is added to pnlView on every refresh; bringing it to the front keeps the
-        ' newest one visible over earlier ones.
+        ' The new view replaces the old one in pnlView; bringing it to the front keeps it
+        ' visible over the panel's other controls.
         usrViewGeneric1.BringToFront()
 
         ' SetFieldNames sets EntityManager, which OpenSetBuilder and SetGridExDataBinding need,
@@ -115,6 +119,7 @@ Public Class frmSelectEntityAndSubItemBatch
         SetSetNames()
         ' EventDoubleClicked is reached through the type, so it is a Shared event and fires for
         ' a double-click in any usrViewGeneric.
+        RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
         AddHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
       End If
     Catch ex As Exception
@@ -154,7 +159,18 @@ Public Class frmSelectEntityAndSubItemBatch
   End Sub
 
   Private Sub chkShowCompleted_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowCompleted.CheckedChanged
-    RefreshSubItems(Me.cboEntityNames.SelectedText)
+    RefreshSubItems(Me.cboEntityNames.SelectedItem)
+  End Sub
+
+  Private Sub frmSelectEntityAndSubItemBatch_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+  End Sub
+
+  Private Sub frmSelectEntityAndSubItemBatch_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+    If Me.Visible AndAlso Me.cboEntityNames.SelectedItem IsNot Nothing Then
+      RemoveHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+      AddHandler Views.usrViewGeneric.EventDoubleClicked, AddressOf usrViewGeneric_EventDoubleClicked
+    End If
   End Sub
 
   Private Sub cboEntityNames_SelectedIndexChanged(sender As Object, e As EventArgs)
@@ -296,7 +312,7 @@ Public Class frmSelectEntityAndSubItemBatch
         Preferences.SetValue(Me.cboEntityNames.SelectedItem + ".SelectedSet", nSetNumber.ToString)
         Me.CurrentSetNumber = nSetNumber
         ClearAllChecked()
-        uibtnBuildSet.Enabled = True
+        uibtnBuildSet.Enabled = (nSetNumber <> 0)
         ' Set 0 is Show all and never prompts.
         If nSetNumber <> 0 Then
           ' An empty bundle string means nothing has been saved for this bundle, so the user is
@@ -333,11 +349,11 @@ Public Class frmSelectEntityAndSubItemBatch
             ' Records whose chosen field is Nothing or empty are left out of both lists, so they
             ' can never be put in a bundle.
             If CEFSelectedField.GetValue(cs) IsNot Nothing Then
-              If Not CEFSelectedField.GetValue(cs) = String.Empty Then
+              If Not CEFSelectedField.GetValue(cs).ToString = String.Empty Then
                 ' The bundle string is matched against the field's value, not the record ID, and
                 ' the trailing "|" is part of the match. Records whose value is found go to the
                 ' selected list, and all others go to the available list.
-                If s.Contains(CEFSelectedField.GetValue(cs).ToString & "|") Then
+                If ("|" & s).Contains("|" & CEFSelectedField.GetValue(cs).ToString & "|") Then
                   f.lbSelected.Items.Add(New Objects.ObjectNamed(cs.ID.ToString, CEFSelectedField.GetValue(cs)))
                 Else
                   f.lbAvail.Items.Add(New Objects.ObjectNamed(cs.ID.ToString, CEFSelectedField.GetValue(cs)))
