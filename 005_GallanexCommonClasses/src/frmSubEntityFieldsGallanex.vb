@@ -518,10 +518,9 @@ Public Class frmSubEntityFieldsGallanex
                 Dim strFieldName As String = Gallanex.Common.Utilities.Strings.StripInvalidCharacters(txtFieldName.Text, "")
 
                 ' The check ignores case and uses the stripped name. With an entity named
-                ' "Orders", a field typed as "orderstotal" is rejected. EntityDescriptor is read
-                ' here before the Nothing test below, so a Nothing entity throws and lands in the
-                ' general Catch.
-                If strFieldName.ToUpper.StartsWith(EntityDescriptor.Name.ToUpper) Then
+                ' "Orders", a field typed as "orderstotal" is rejected. The check is skipped when
+                ' EntityDescriptor is Nothing.
+                If Not EntityDescriptor Is Nothing AndAlso strFieldName.ToUpper.StartsWith(EntityDescriptor.Name.ToUpper) Then
                     MessageBox.Show("Field '" & txtFieldName.Text & "' cannot beging with the table name. Please use a different name.", "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 End If
@@ -539,14 +538,14 @@ Public Class frmSubEntityFieldsGallanex
 
 
                     ' get the field
-                    Dim cField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(txtFieldName.Text, cCustomFields)
+                    Dim cField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(strFieldName, cCustomFields)
 
                     ' exit sub if the field already exists
                     If Not cField Is Nothing Then
                         ' field already exists
                         MessageBox.Show("Field '" & txtFieldName.Text & "' already exists. Please use a different name.", "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        ' A field found by this alias blocks creation. The lookup uses the text as
-                        ' typed, not the stripped name.
+                        ' A field found by this alias blocks creation. The lookup uses the stripped
+                        ' name.
                         Return False
                     End If
 
@@ -671,7 +670,11 @@ Public Class frmSubEntityFieldsGallanex
                 ' This save writes the field with any old binding already set to None. The new
                 ' PickListAttribute assigned below reaches the database only through the save in
                 ' the HasChanges block.
-                HostFramework.Fields.Save(Me.FieldDescriptor)
+                Try
+                    HostFramework.Fields.Save(Me.FieldDescriptor)
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                End Try
                 ' ********************************************************
 
                 If uicboPickList.SelectedItem = "(none)" Then
@@ -711,9 +714,14 @@ Public Class frmSubEntityFieldsGallanex
 
 
             ' The same Nothing-equals-empty rule applies here. A field saved without an alias gets
-            ' its name as alias; a field named Region gets the alias Region.
+            ' the alias typed in the alias box, or its name when that box is empty; a field named
+            ' Region then gets the alias Region.
             If FieldDescriptor.Alias = String.Empty Then
-                FieldDescriptor.Alias = FieldDescriptor.Name
+                If txtAlias.Text = String.Empty Then
+                    FieldDescriptor.Alias = FieldDescriptor.Name
+                Else
+                    FieldDescriptor.Alias = txtAlias.Text
+                End If
             End If
 
             If FieldDescriptor.HasChanges Then
@@ -731,17 +739,20 @@ Public Class frmSubEntityFieldsGallanex
 
                 ' save the field
                 HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.Configuration)
-                HostFramework.Fields.Save(Me.FieldDescriptor)
-                ' ********************************************************
+                Try
+                    HostFramework.Fields.Save(Me.FieldDescriptor)
+                    ' ********************************************************
 
-                ' now if the user changed the data type, convert the table.
-                If Me.FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
-                    HostFramework.Fields.Convert(Me.FieldDescriptor, CType(CByte(uicboACTDataType.SelectedItem), Act.Framework.Database.FieldDataType))
-                End If
-
-                ' The configuration lock is released after the save and any type conversion, and
-                ' only then is the schema refreshed.
-                HostFramework.Database.UnlockDatabase()
+                    ' now if the user changed the data type, convert the table.
+                    If Me.FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
+                        HostFramework.Fields.Convert(Me.FieldDescriptor, CType(CByte(uicboACTDataType.SelectedItem), Act.Framework.Database.FieldDataType))
+                    End If
+                Finally
+                    ' The configuration lock is released after the save and any type conversion, and
+                    ' only then is the schema refreshed. The notifications suspended above resume.
+                    HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                End Try
 
                 Me.HostFramework.Fields.RefreshSchema()
 
@@ -755,10 +766,10 @@ Public Class frmSubEntityFieldsGallanex
             MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         Catch ex As Exception
-            ' Any failure other than NotImplementedException is only shown here. Control then
-            ' reaches the final Return True, so uiBtnFinish_Click still sets DialogResult OK and
-            ' closes the form.
+            ' Any failure other than NotImplementedException is shown here and returns False, so
+            ' uiBtnFinish_Click keeps the form open.
             MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
 
         Return True

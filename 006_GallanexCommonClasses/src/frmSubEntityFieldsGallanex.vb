@@ -518,8 +518,8 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                     End If
 
                     Dim cm As CustomSubEntityManager(Of CustomSubEntityGallanex) = Me.HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(Me.EntityDescriptor)
-                    ' The alias lookup uses the text as typed, not the stripped name.
-                    Dim fd As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(txtFieldName.Text, cm)
+                    ' The alias lookup uses the stripped name, the one the new field gets.
+                    Dim fd As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(fieldname, cm)
                     If Not (fd Is Nothing) Then
                         MessageBox.Show("Field '" & txtFieldName.Text & "' already exists. Please use a different name.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Return False
@@ -610,8 +610,12 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                 End If
 
                 HostFramework.Database.LockDatabase(DatabaseLockReason.Update)
-                Cursor.Current = Cursors.WaitCursor
-                HostFramework.Fields.Save(FieldDescriptor)
+                Try
+                    Cursor.Current = Cursors.WaitCursor
+                    HostFramework.Fields.Save(FieldDescriptor)
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                End Try
 
                 If uicboPickList.SelectedValue = "(none)" Then
                     If Not (FieldDescriptor.Attributes(FieldProperty.PickList) Is Nothing) Then
@@ -650,21 +654,26 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                 ' RefreshSchema, and notifications resume only after the schema is reloaded.
                 DescriptorBaseManager.SuspendNotification()
                 Me.HostFramework.Database.LockDatabase(DatabaseLockReason.Update)
-                ' DoEvents lets the wait cursor paint before the save blocks the UI thread.
-                Application.DoEvents()
-                Cursor.Current = Cursors.WaitCursor
-                HostFramework.Fields.Save(FieldDescriptor)
+                Try
+                    ' DoEvents lets the wait cursor paint before the save blocks the UI thread.
+                    Application.DoEvents()
+                    Cursor.Current = Cursors.WaitCursor
+                    HostFramework.Fields.Save(FieldDescriptor)
 
-                ' The descriptor keeps its stored type through Save, so a type chosen on the first
-                ' panel is applied here by Convert, using the byte value of the selected
-                ' FieldDataType.
-                If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedValue Then
-                    HostFramework.Fields.Convert(FieldDescriptor, CByte(uicboACTDataType.SelectedValue))
-                End If
-                HostFramework.Database.UnlockDatabase()
-                Application.DoEvents()
-                HostFramework.Fields.RefreshSchema()
-                DescriptorBaseManager.ResumeNotification()
+                    ' The descriptor keeps its stored type through Save, so a type chosen on the first
+                    ' panel is applied here by Convert, using the byte value of the selected
+                    ' FieldDataType.
+                    If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedValue Then
+                        HostFramework.Fields.Convert(FieldDescriptor, CByte(uicboACTDataType.SelectedValue))
+                    End If
+                Finally
+                    ' Also when the save or conversion fails: the lock is released and the
+                    ' notifications resumed.
+                    HostFramework.Database.UnlockDatabase()
+                    Application.DoEvents()
+                    HostFramework.Fields.RefreshSchema()
+                    DescriptorBaseManager.ResumeNotification()
+                End Try
                 Application.DoEvents()
                 Cursor.Current = saveCursor
             End If
@@ -676,6 +685,7 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
             Return False
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
 
         Return True

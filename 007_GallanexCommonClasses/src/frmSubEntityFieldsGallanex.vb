@@ -447,9 +447,9 @@ Public Class frmSubEntityFieldsGallanex
             If FieldDescriptor Is Nothing Then
                 ' field already exists?
                 Dim mEntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(EntityDescriptor)
-                ' Duplicates are detected by looking up the typed name as an alias. Returning
+                ' Duplicates are detected by looking up the stripped name as an alias. Returning
                 ' False leaves the dialog open so the name can be changed.
-                Dim cCheckField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(txtFieldName.Text, mEntityManager)
+                Dim cCheckField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(Gallanex.Common.Utilities.Strings.StripInvalidCharacters(txtFieldName.Text, ""), mEntityManager)
                 If Not cCheckField Is Nothing Then
                     MessageBox.Show("Field '" & txtFieldName.Text & "' already exists. Please use a different name.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return False
@@ -547,12 +547,14 @@ Public Class frmSubEntityFieldsGallanex
                     FieldDescriptor.Attributes(FieldProperty.PickList) = PickListAttribute.None
                 End If
 
-                ' The schema lock taken here is released only by UnlockDatabase inside the
-                ' HasChanges block below. The field is saved first with its pick list cleared, and
-                ' the chosen list is bound afterwards.
+                ' The schema lock taken here is released once this save ends. The field is saved
+                ' first with its pick list cleared, and the chosen list is bound afterwards.
                 HostFramework.Database.LockDatabase(DatabaseLockReason.Schema)
-
-                HostFramework.Fields.Save(FieldDescriptor)
+                Try
+                    HostFramework.Fields.Save(FieldDescriptor)
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                End Try
 
                 If uicboPickList.SelectedItem = "(none)" Then
                     If Not FieldDescriptor.Attributes(FieldProperty.PickList) Is Nothing Then
@@ -583,10 +585,10 @@ Public Class frmSubEntityFieldsGallanex
             If FieldDescriptor.Attributes.Contains(FieldProperty.Trigger) Then
             End If
 
-            ' Alias
+            ' Alias: the one typed in the alias box, else the name
             If FieldDescriptor.Alias = String.Empty Then
 
-                FieldDescriptor.Alias = FieldDescriptor.Name
+                FieldDescriptor.Alias = IIf(txtAlias.Text = String.Empty, FieldDescriptor.Name, txtAlias.Text)
             End If
 
             ' Save, type conversion, unlock and schema refresh only run when the descriptor
@@ -599,15 +601,18 @@ Public Class frmSubEntityFieldsGallanex
                 DescriptorBaseManager.SuspendNotification()
 
                 HostFramework.Database.LockDatabase(DatabaseLockReason.Schema)
-                HostFramework.Fields.Save(FieldDescriptor)
+                Try
+                    HostFramework.Fields.Save(FieldDescriptor)
 
-                ' A new field is built with the selected type, so Convert runs only when an
-                ' existing field's type was changed on step 1.
-                If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
-                    HostFramework.Fields.Convert(FieldDescriptor, CByte(uicboACTDataType.SelectedItem))
-                End If
-
-                HostFramework.Database.UnlockDatabase()
+                    ' A new field is built with the selected type, so Convert runs only when an
+                    ' existing field's type was changed on step 1.
+                    If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
+                        HostFramework.Fields.Convert(FieldDescriptor, CByte(uicboACTDataType.SelectedItem))
+                    End If
+                Finally
+                    HostFramework.Database.UnlockDatabase()
+                    DescriptorBaseManager.ResumeNotification()
+                End Try
 
                 HostFramework.Fields.RefreshSchema()
 
@@ -621,6 +626,7 @@ Public Class frmSubEntityFieldsGallanex
             Return False
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SaveFieldChanges")
+            Return False
         End Try
         Return True
     End Function

@@ -431,9 +431,9 @@ Public Class frmSubEntityFieldsGallanex
                 Else
                     Dim mgr As CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = Me.HostFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(Me.EntityDescriptor)
                     Dim desc As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
-                    ' Looks the name up by alias on the sub-entity. A match stops the save and
-                    ' keeps the dialog open.
-                    desc = CustomSubEntity.GetFieldDescriptorByAlias(Me.txtFieldName.Text, mgr)
+                    ' Looks the stripped name up by alias on the sub-entity. A match stops the save
+                    ' and keeps the dialog open.
+                    desc = CustomSubEntity.GetFieldDescriptorByAlias(strFieldname, mgr)
                     If Not desc Is Nothing Then
                         MessageBox.Show("Field '" & Me.txtFieldName.Text & "' already exists. Please use a different name.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Return False
@@ -513,7 +513,11 @@ Public Class frmSubEntityFieldsGallanex
                     FieldDescriptor.Attributes.Item(FieldProperty.PickList) = PickListAttribute.None
                 End If
                 Me.HostFramework.Database.LockDatabase(DatabaseLockReason.FieldChange)
-                Me.HostFramework.Fields.Save(FieldDescriptor)
+                Try
+                    Me.HostFramework.Fields.Save(FieldDescriptor)
+                Finally
+                    Me.HostFramework.Database.UnlockDatabase()
+                End Try
                 If uicboPickList.SelectedItem = "(none)" Then
                     If Not FieldDescriptor.Attributes.Item(FieldProperty.PickList) Is Nothing Then
                         FieldDescriptor.Attributes.Item(FieldProperty.PickList) = PickListAttribute.None
@@ -534,9 +538,9 @@ Public Class frmSubEntityFieldsGallanex
             End If
             If FieldDescriptor.Attributes.Contains(FieldProperty.Trigger) Then
             End If
-            ' An empty alias falls back to the field name.
+            ' An empty alias takes the one typed in the alias box, else the field name.
             If FieldDescriptor.Alias = String.Empty Then
-                FieldDescriptor.Alias = FieldDescriptor.Name
+                FieldDescriptor.Alias = IIf(txtAlias.Text = String.Empty, FieldDescriptor.Name, txtAlias.Text)
             End If
             ' Nothing is locked or saved when the descriptor reports no changes.
             If FieldDescriptor.HasChanges Then
@@ -546,13 +550,17 @@ Public Class frmSubEntityFieldsGallanex
                 DescriptorBaseManager.SuspendNotification()
 
                 Me.HostFramework.Database.LockDatabase(DatabaseLockReason.FieldChange)
-                Me.HostFramework.Fields.Save(FieldDescriptor)
-                ' A data type changed in the combo box is applied after the save through Convert,
-                ' between the database lock and unlock.
-                If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
-                    Me.HostFramework.Fields.Convert(FieldDescriptor, CType(CType(uicboACTDataType.SelectedItem, Byte), Database.FieldDataType))
-                End If
-                Me.HostFramework.Database.UnlockDatabase()
+                Try
+                    Me.HostFramework.Fields.Save(FieldDescriptor)
+                    ' A data type changed in the combo box is applied after the save through Convert,
+                    ' between the database lock and unlock.
+                    If FieldDescriptor.FieldDataType <> uicboACTDataType.SelectedItem Then
+                        Me.HostFramework.Fields.Convert(FieldDescriptor, CType(CType(uicboACTDataType.SelectedItem, Byte), Database.FieldDataType))
+                    End If
+                Finally
+                    Me.HostFramework.Database.UnlockDatabase()
+                    DescriptorBaseManager.ResumeNotification()
+                End Try
 
                 ' The schema is refreshed only after the database is unlocked.
                 Me.HostFramework.Fields.RefreshSchema()
