@@ -92,9 +92,10 @@ Public Class frmSubEntityFieldsSecurityGallanex
 
        ''' <summary>
        ''' This runs on every close, including Finish and the Cancel button, so the constructor's
-       ''' lock is released however the dialog ends.
+       ''' lock is released, and the notices it suspended resumed, however the dialog ends.
        ''' </summary>
        Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+		Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
 		Me.UnlockDatabase()
 	End Sub
 
@@ -167,7 +168,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
                    Me.GridLoadUsers()
 
 
-                   Me.GridLoadUsers()
+                   Me.GridLoadTeams()
 
                Else
                    ' The user declined, so the combo goes back to what is actually stored, not to
@@ -443,7 +444,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
 
                Next
                Me.GridEX2.SetDataBinding(DT, "")
-               Me.GridEX1.Refresh()
+               Me.GridEX2.Refresh()
            Catch ex As Exception
                LogError.Write(ex, "GridLoadTeams")
            End Try

@@ -77,9 +77,11 @@ Public Class frmSubEntityFieldsSecurityGallanex
     End Sub
 
     ''' <summary>
-    ''' Runs for Finish, Cancel and closing the window, so every way out releases the lock.
+    ''' Runs for Finish, Cancel and closing the window, so every way out releases the lock and
+    ''' resumes the notices LockDatabase suspended.
     ''' </summary>
     Private Sub FormClosing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
         UnlockDatabase()
     End Sub
 
@@ -482,7 +484,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
             Next
 
             GridEX2.SetDataBinding(dt, "")
-            GridEX1.Refresh()
+            GridEX2.Refresh()
 
         Catch ex As Exception
             LogError.Write(ex, "GridLoadTeams")

@@ -99,6 +99,8 @@ Public Class frmSubEntityFieldsSecurityGallanex
 
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
+        ' Resumes the notices LockDatabase suspended, once, however the dialog ends.
+        DescriptorBaseManager.ResumeNotification()
         Me.UnlockDatabase()
 
     End Sub

@@ -78,6 +78,8 @@ Public Class frmSubEntityFieldsSecurityGallanex
     ''' UnlockDatabase can run twice.
     ''' </summary>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        ' Resumes the notices LockDatabase suspended, once, however the dialog ends.
+        Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
         UnlockDatabase()
     End Sub
     ''' <summary>
