@@ -65,7 +65,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 t = t + 1
             End If
         Next
-        Dim oA(t) As Guid
+        Dim oA(t - 1) As Guid
         For Each oX As Contact In ContactList
             If oX.ContactType = ContactType.User Then
                 oA(i) = oX.ID
@@ -86,7 +86,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 t = t + 1
             End If
         Next
-        Dim oA(t) As Guid
+        Dim oA(t - 1) As Guid
         For Each oX As Contact In ContactList
             If oX.ContactType = ContactType.Contact Then
                 oA(i) = oX.ID
@@ -387,14 +387,14 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Dim WorkgroupRegistrySharedApplicationPath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString()
 
 
+            If PreferencesNetwork Is Nothing Then
+                PreferencesNetwork = New Preferences_Impact(LocalRegistrySharedApplicationPath, WorkgroupRegistrySharedApplicationPath, Me.HostFramework.CurrentDatabase)
+            End If
+
             ' When the shared preference folder does not exist, it falls back to the
             ' Gallanex\Toolkit folder under the workgroup path.
             If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
                 PreferencesNetwork.PreferenceFolderShared = WorkgroupRegistrySharedApplicationPath & "\Gallanex\Toolkit\"
-            End If
-
-            If PreferencesNetwork Is Nothing Then
-                PreferencesNetwork = New Preferences_Impact(LocalRegistrySharedApplicationPath, WorkgroupRegistrySharedApplicationPath, Me.HostFramework.CurrentDatabase)
             End If
 
             If Me.Preferences_Entity Is Nothing Then
@@ -452,21 +452,21 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 ' Links are copied only when the list is present and non-empty. An empty or
                 ' missing list leaves the item's current links untouched. Current is late bound
                 ' under Option Strict Off, so setContacts is resolved at run time.
-                If Not ContactList Is Nothing Then
+                If Not ContactList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
                     If Not ContactList.Count = 0 Then
                         Me.EntityBindingSource.Current.setContacts(ContactList)
                     End If
                 End If
 
                 Dim oCompanyList As CompanyList = Activities.GetCompanies(Me.HostFramework, Me.ActivityTemplate)
-                If Not oCompanyList Is Nothing Then
+                If Not oCompanyList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
                     If Not oCompanyList.Count = 0 Then
                         Me.EntityBindingSource.Current.setCompanies(oCompanyList)
                     End If
                 End If
 
                 Dim oGroupList As GroupList = Activities.GetGroups(Me.HostFramework, Me.ActivityTemplate)
-                If Not oGroupList Is Nothing Then
+                If Not oGroupList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
                     If Not oGroupList.Count = 0 Then
                         Me.EntityBindingSource.Current.setGroups(oGroupList)
                     End If
@@ -474,7 +474,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                 Dim oOpportunityList As OpportunityList = Activities.GetOpportunities(Me.HostFramework, Me.ActivityTemplate)
                 If System.Reflection.Assembly.GetEntryAssembly().GetName().Version > New Version(12, 0, 0, 0) Then
-                    If Not oOpportunityList Is Nothing Then
+                    If Not oOpportunityList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
                         If Not oOpportunityList.Count = 0 Then
                             Me.EntityBindingSource.Current.setOpportunities(oOpportunityList)
                         End If
@@ -559,12 +559,12 @@ Public Sub New(ByVal HostApplication As ActApplication _
         Dim WorkgroupRegistrySharedApplicationPath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString()
 
 
-        If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
-            PreferencesNetwork.PreferenceFolderShared = WorkgroupRegistrySharedApplicationPath & "\Gallanex\Toolkit\"
-        End If
-
         If PreferencesNetwork Is Nothing Then
             PreferencesNetwork = New Preferences_Impact(LocalRegistrySharedApplicationPath, WorkgroupRegistrySharedApplicationPath, Me.HostFramework.CurrentDatabase)
+        End If
+
+        If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
+            PreferencesNetwork.PreferenceFolderShared = WorkgroupRegistrySharedApplicationPath & "\Gallanex\Toolkit\"
         End If
 
         If Me.Preferences_Entity Is Nothing Then

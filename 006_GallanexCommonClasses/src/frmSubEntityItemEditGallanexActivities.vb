@@ -635,7 +635,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             If Contact.ContactType = ContactType.User Then count += 1
 
         Next
-        ReDim accessors(count)
+        ReDim accessors(count - 1)
 
         For Each Contact As Contact In ContactList
             If Contact.ContactType = ContactType.User Then
@@ -665,7 +665,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             If Contact.ContactType = ContactType.Contact Then count += 1
 
         Next
-        ReDim accessors(count)
+        ReDim accessors(count - 1)
 
         For Each Contact As Contact In ContactList
             If Contact.ContactType = ContactType.Contact Then
@@ -912,10 +912,10 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             ' A shared folder that does not exist falls back to <workgroup>\Gallanex\Toolkit\. The
             ' trailing backslash matters because file names are appended to it directly.
+            If PreferencesNetwork Is Nothing Then PreferencesNetwork = New Preferences_Impact(sLocalPath, sWGPath, HostFramework.CurrentDatabase)
             If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
                 PreferencesNetwork.PreferenceFolderShared = String.Concat(sWGPath, "\Gallanex\Toolkit\")
             End If
-            If PreferencesNetwork Is Nothing Then PreferencesNetwork = New Preferences_Impact(sLocalPath, sWGPath, HostFramework.CurrentDatabase)
             If Me.Preferences_Entity Is Nothing Then Me.Preferences_Entity = New Preferences_View(sLocalPath, sWGPath, Me.HostFramework.CurrentDatabase, EntityName, PreferencesNetwork.SharedPreferences(), String.Empty)
 
             ' UpdateNavBar runs again after SetBinding, once the layout controls exist.
@@ -962,7 +962,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                 If Not ContactList Is Nothing Then
                     If ContactList.Count <> 0 Then
-                        If EntityBindingSource.Current IsNot Nothing Then
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                             EntityBindingSource.Current.setContacts(ContactList)
                         End If
                     End If
@@ -971,7 +971,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 oCompanyList = Activities.GetCompanies(Me.HostFramework, ActivityTemplate)
                 If Not oCompanyList Is Nothing Then
                     If oCompanyList.Count <> 0 Then
-                        If EntityBindingSource.Current IsNot Nothing Then
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                             EntityBindingSource.Current.setCompanies(oCompanyList)
                         End If
                     End If
@@ -980,7 +980,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 oGroupList = Activities.GetGroups(Me.HostFramework, ActivityTemplate)
                 If Not oGroupList Is Nothing Then
                     If oGroupList.Count <> 0 Then
-                        If EntityBindingSource.Current IsNot Nothing Then
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                             EntityBindingSource.Current.setGroups(oGroupList)
                         End If
                     End If
@@ -990,7 +990,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 If System.Reflection.Assembly.GetEntryAssembly.GetName().Version > New Version(12, 0, 0, 0) Then
                     If Not oOpportunities Is Nothing Then
                         If oOpportunities.Count <> 0 Then
-                            If EntityBindingSource.Current IsNot Nothing Then
+                            If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                                 EntityBindingSource.Current.setOpportunities(oOpportunities)
                             End If
                         End If
@@ -1104,12 +1104,12 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Dim sWGPath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString()
 
 
-            If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
-                PreferencesNetwork.PreferenceFolderShared = String.Concat(sWGPath, "\Gallanex\Toolkit\")
-            End If
-
             If PreferencesNetwork Is Nothing Then
                 PreferencesNetwork = New Preferences_Impact(sLocalPath, sWGPath, HostFramework.CurrentDatabase)
+            End If
+
+            If Not System.IO.Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
+                PreferencesNetwork.PreferenceFolderShared = String.Concat(sWGPath, "\Gallanex\Toolkit\")
             End If
             If Me.Preferences_Entity Is Nothing Then
                 Me.Preferences_Entity = New Preferences_View(sLocalPath, sWGPath, Me.HostFramework.CurrentDatabase, EntityName, PreferencesNetwork.SharedPreferences(), String.Empty)

@@ -125,7 +125,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 i = i + 1
             End If
         Next
-        Dim guidArray(i) As Guid
+        Dim guidArray(i - 1) As Guid
         For Each oContact As Contact In ContactList
             If oContact.ContactType = ContactType.User Then
                 guidArray(x) = oContact.ID
@@ -149,7 +149,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 i = i + 1
             End If
         Next
-        Dim guidArray(i) As Guid
+        Dim guidArray(i - 1) As Guid
         For Each oContact As Contact In ContactList
             If oContact.ContactType = ContactType.Contact Then
                 guidArray(x) = oContact.ID
@@ -288,11 +288,11 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
             End If
             Dim sMyDocumentPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V5\Gallanex.UI.Toolkit\"
             Dim AppPath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString
-            If Not System.IO.Directory.Exists(Me.PreferencesNetwork.PreferenceFolderShared) Then
-                Me.PreferencesNetwork.PreferenceFolderShared = AppPath & "\Gallanex\Toolkit\"
-            End If
             If Me.PreferencesNetwork Is Nothing Then
                 Me.PreferencesNetwork = New Gallanex.Common.Classes.Preferences_Impact(sMyDocumentPath, AppPath, HostFramework.CurrentDatabase)
+            End If
+            If Not System.IO.Directory.Exists(Me.PreferencesNetwork.PreferenceFolderShared) Then
+                Me.PreferencesNetwork.PreferenceFolderShared = AppPath & "\Gallanex\Toolkit\"
             End If
             If Me.Preferences_Entity Is Nothing Then
                 Me.Preferences_Entity = New Gallanex.Common.Classes.Preferences_View(sMyDocumentPath, AppPath, Me.HostFramework.CurrentDatabase, EntityName, Me.PreferencesNetwork.SharedPreferences, String.Empty)
