@@ -123,7 +123,6 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
         Try
             If Me.DialogResult = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
 
             Else
                 ' When SaveChanges returns False, the form stays open so the user can correct the
@@ -179,6 +178,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             If Result = System.Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
                 Dim args As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, args)
             Else

@@ -478,7 +478,6 @@ Public Class frmSubEntityItemEditGallanexActivities
             ' so that takes this path too, without saving.
             If Me.DialogResult = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
             ElseIf SaveChanges() Then
                 e.Cancel = False
                 For Each ctl1 As Control In Me.Controls
@@ -518,6 +517,7 @@ Public Class frmSubEntityItemEditGallanexActivities
             If uiResult = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 Dim EI As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, EI)
             Else

@@ -557,7 +557,6 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
         Try
             If Me.DialogResult = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
             Else
                 ' Any result other than Cancel goes through SaveChanges, including OK from Save &
                 ' Close and Ignore set after the designer. A failed save keeps the form open.
@@ -608,6 +607,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
             If Answer = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
                 Dim mEI As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, mEI)
             Else
