@@ -670,9 +670,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                         cControl.Tag = strACTField
                     End If
 
-                End If
-
-            Else
+                Else
                 'Tagged Fields
                 If strACTField <> String.Empty Then
 
@@ -705,6 +703,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                         End If
                     End If
 
+                End If
                 End If
             End If
 
