@@ -85,12 +85,12 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ElseIf TypeOf cControl Is AttachedToTextCompany Then
                 Dim Companies As CompanyList = Nothing
                 Companies = CType(cControl, AttachedToTextCompany).EntityBindingSource.Current.getCompanies(Nothing)
-                If Companies IsNot Nothing Then Activity.SetCompanies(Companies)
+                If Companies IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetCompanies", CallType.Method, Companies)
             ElseIf TypeOf cControl Is AttachedToCompanies Then
             ElseIf TypeOf cControl Is AttachedToTextGroup Then
                 Dim Groups As GroupList = Nothing
                 Groups = CType(cControl, AttachedToTextGroup).EntityBindingSource.Current.getGroups(Nothing)
-                If Groups IsNot Nothing Then Activity.SetGroups(Groups)
+                If Groups IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetGroups", CallType.Method, Groups)
             ElseIf TypeOf cControl Is AttachedToGroups Then
 
             ElseIf TypeOf cControl Is AttachedToTextOpportunity Then
@@ -98,7 +98,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Items = CType(cControl, AttachedToTextOpportunity).EntityBindingSource.Current.getOpportunities(Nothing)
                 ' SetOpportunities is called late-bound by name. A missing or renamed method fails
                 ' only at run time and is logged by the outer handler.
-                If Items IsNot Nothing Then CallByName(Activity, "SetOpportunities", CallType.Method, Items)
+                If Items IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetOpportunities", CallType.Method, Items)
             ElseIf TypeOf cControl Is AttachedToOpportunities Then
 
             ElseIf TypeOf cControl Is AttachedToList Then
@@ -107,13 +107,13 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 ContactList = CType(cControl, AttachedToList).EntityBindingSource.Current.getContacts(Nothing)
 
                 Dim Companies As CompanyList = CType(cControl, AttachedToList).EntityBindingSource.Current.getCompanies(Nothing)
-                If Companies IsNot Nothing Then Activity.SetCompanies(Companies)
+                If Companies IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetCompanies", CallType.Method, Companies)
 
                 Dim Groups As GroupList = CType(cControl, AttachedToList).EntityBindingSource.Current.getGroups(Nothing)
-                If Groups IsNot Nothing Then Activity.SetGroups(Groups)
+                If Groups IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetGroups", CallType.Method, Groups)
 
                 Dim Items As OpportunityList = CType(cControl, AttachedToList).EntityBindingSource.Current.getOpportunities(Nothing)
-                If Items IsNot Nothing Then CallByName(Activity, "SetOpportunities", CallType.Method, Items)
+                If Items IsNot Nothing Then CallByName(If(Me.Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetOpportunities", CallType.Method, Items)
 
             ElseIf TypeOf cControl Is usrRecurrencePattern Then
                 ' The recurrence control writes its own pattern into the activity.
@@ -472,8 +472,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                     ' The source is the file of the same name under the framework folder for the
                     ' runtime version of the assembly that defines the exception. The target is
                     ' the Plugins folder beside the application.
-                    Dim mscoffice10dll As String = "C:\Windows\Microsoft.NET\Framework\" & ex2.GetType.Assembly.ImageRuntimeVersion & "\" & ex2.FileName & ".dll"
-                    Dim newpluginfile As String = Application.StartupPath & "\" & "Plugins" & "\" & ex2.FileName & ".dll"
+                    Dim mscoffice10dll As String = "C:\Windows\Microsoft.NET\Framework\" & ex2.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex2.FileName).Name & ".dll"
+                    Dim newpluginfile As String = Application.StartupPath & "\" & "Plugins" & "\" & New System.Reflection.AssemblyName(ex2.FileName).Name & ".dll"
 
                     If System.IO.File.Exists(mscoffice10dll) Then
 
@@ -505,7 +505,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 End If
 
             Catch ex3 As Exception
-
+                Call LogError.Write(ex3, "ToolKitDesigner")
 
             End Try
 

@@ -1534,8 +1534,8 @@ Public Class frmSubEntityItemEditGallanex
                         ' C:\Windows\Microsoft.NET\Framework\v4.0.30319\<name>.dll. The copy goes
                         ' to the Plugins folder under the host's startup path, only with the
                         ' user's consent and only when no copy is there yet.
-                        Dim msdir As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                        Dim appdir As String = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                        Dim msdir As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                        Dim appdir As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
                         If File.Exists(msdir) Then
                             If Not File.Exists(appdir) Then
                                 If MessageBox.Show("ERROR: Could not load file or assembly: " & ex.FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr & "Do you want to correct this other plug-ins behavior?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then

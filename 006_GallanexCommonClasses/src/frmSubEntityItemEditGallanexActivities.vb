@@ -1628,11 +1628,10 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Dim x As String = ""
 
             ElseIf TypeOf cControl Is Gallanex.Common.Classes.CustomControls.AttachedToTextCompany Then
-                ' This writes straight to Activity. With a template Activity is Nothing, so the
-                ' call throws, the error is logged, and this control's children are not visited.
+                ' This writes straight to Activity, or to ActivityTemplate when Activity is Nothing.
                 Dim oCompanyList As Act.Framework.Companies.CompanyList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToTextCompany).EntityBindingSource.Current, Object).getCompanies(Nothing)
                 If Not oCompanyList Is Nothing Then
-                    Activity.SetCompanies(oCompanyList)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetCompanies", CallType.Method, oCompanyList)
                 End If
 
             ElseIf TypeOf cControl Is CustomControls.AttachedToCompanies Then
@@ -1641,7 +1640,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             ElseIf TypeOf cControl Is Gallanex.Common.Classes.CustomControls.AttachedToTextGroup Then
                 Dim oGroupList As Act.Framework.Groups.GroupList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToTextGroup).EntityBindingSource.Current, Object).getGroups(Nothing)
                 If Not oGroupList Is Nothing Then
-                    Activity.SetGroups(oGroupList)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetGroups", CallType.Method, oGroupList)
                 End If
 
             ElseIf TypeOf cControl Is CustomControls.AttachedToGroups Then
@@ -1653,7 +1652,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                     ' This is a late-bound call. If the Activity type has no SetOpportunities
                     ' member it raises MissingMemberException, which is logged, and this control's
                     ' children are skipped.
-                    CallByName(Activity, "SetOpportunities", CallType.Method, oOpportunityList)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetOpportunities", CallType.Method, oOpportunityList)
                 End If
 
             ElseIf TypeOf cControl Is CustomControls.AttachedToOpportunities Then
@@ -1663,15 +1662,15 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Me.ContactList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToList).EntityBindingSource.Current, Object).getContacts(Nothing)
                 Dim oCompanies As Act.Framework.Companies.CompanyList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToList).EntityBindingSource.Current, Object).getCompanies(Nothing)
                 If Not oCompanies Is Nothing Then
-                    Activity.SetCompanies(oCompanies)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetCompanies", CallType.Method, oCompanies)
                 End If
                 Dim oGroups As Act.Framework.Groups.GroupList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToList).EntityBindingSource.Current, Object).getGroups(Nothing)
                 If Not oGroups Is Nothing Then
-                    Activity.SetGroups(oGroups)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetGroups", CallType.Method, oGroups)
                 End If
                 Dim oOpportunity As Act.Framework.Opportunities.OpportunityList = CType(CType(cControl, Gallanex.Common.Classes.CustomControls.AttachedToList).EntityBindingSource.Current, Object).getOpportunities(Nothing)
                 If Not oOpportunity Is Nothing Then
-                    CallByName(Activity, "SetOpportunities", CallType.Method, oOpportunity)
+                    CallByName(If(Activity Is Nothing, CObj(ActivityTemplate), Activity), "SetOpportunities", CallType.Method, oOpportunity)
                 End If
 
             ElseIf TypeOf cControl Is Gallanex.Common.Classes.CustomControls.usrRecurrencePattern Then
@@ -1948,8 +1947,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 ' only when it exists there, is not already in Plugins, and the user agrees. The
                 ' message is compared on its first 31 characters.
                 If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim SourceFile As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                    Dim DestinationFile As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                    Dim SourceFile As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                    Dim DestinationFile As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
                     If System.IO.File.Exists(SourceFile) Then
                         If Not System.IO.File.Exists(DestinationFile) Then
                             If System.Windows.Forms.MessageBox.Show("ERROR: Could not load file or assembly: " & ex.FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr & "Do you want to correct this other plug-ins behavior?", "Impact Suite", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Error, System.Windows.Forms.MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
@@ -1964,7 +1963,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                     LogError.Write(ex, ex.Message)
                 End If
             Catch ex As Exception
-
+                LogError.Write(ex, "ToolKitDesigner")
             End Try
 
             Me.DialogResult = DialogResult.Ignore

@@ -1080,8 +1080,8 @@ Public Class usrSubEntityItemEditGallanex
                 ' that makes Substring throw into the outer catch, which skips the layout reload
                 ' below.
                 If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim absoluteSourcePath As String = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + CType(ex, System.IO.FileLoadException).FileName + ".dll"
-                    Dim absoluteDestinationPath As String = Application.StartupPath & "\Plugins\" & CType(ex, System.IO.FileLoadException).FileName & ".dll"
+                    Dim absoluteSourcePath As String = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + New System.Reflection.AssemblyName(CType(ex, System.IO.FileLoadException).FileName).Name + ".dll"
+                    Dim absoluteDestinationPath As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(CType(ex, System.IO.FileLoadException).FileName).Name & ".dll"
                     If System.IO.File.Exists(absoluteSourcePath) Then
                         If Not System.IO.File.Exists(absoluteDestinationPath) Then
                             If MessageBox.Show("ERROR: Could not load file or assembly: " & CType(ex, System.IO.FileLoadException).FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr & _

@@ -1321,8 +1321,8 @@ Public Class frmSubEntityItemEditGallanexActivities
                     ' "v4.0.30319". The copy happens only when the framework file exists and the
                     ' plug-in folder has no copy. The user is asked to restart the host
                     ' afterwards.
-                    lfilename = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + ex.FileName + ".dll"
-                    lfilename2 = Application.StartupPath + "\Plugins\" + ex.FileName + ".dll"
+                    lfilename = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + New System.Reflection.AssemblyName(ex.FileName).Name + ".dll"
+                    lfilename2 = Application.StartupPath + "\Plugins\" + New System.Reflection.AssemblyName(ex.FileName).Name + ".dll"
                     If IO.File.Exists(lfilename) Then
                         If Not IO.File.Exists(lfilename2) Then
                             If MessageBox.Show("ERROR: Could not load file or assembly: " + ex.FileName + vbCr + "Microsoft framework files access was denied." + vbCr + vbCr + "Do you want to correct this other plug-ins behavior?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
@@ -1337,7 +1337,7 @@ Public Class frmSubEntityItemEditGallanexActivities
                     LogError.Write(ex, ex.Message)
                 End If
             Catch ex As Exception
-                'unusable
+                LogError.Write(ex, "ToolKitDesigner")
             End Try
             ' Reached after every designer outcome, including exceptions thrown by the designer
             ' dialog.

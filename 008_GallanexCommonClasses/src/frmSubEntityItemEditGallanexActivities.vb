@@ -1474,8 +1474,8 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 ' "Could not load file or assembly" is exactly 31 characters long. Other
                 ' FileLoadException messages are only logged.
                 If Ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim filename As String = "C:\Windows\Microsoft.NET\Framework\" & Ex.GetType.Assembly.ImageRuntimeVersion & "\" & Ex.FileName & ".dll"
-                    Dim filename2 As String = Application.StartupPath & "\Plugins\" & Ex.FileName & ".dll"
+                    Dim filename As String = "C:\Windows\Microsoft.NET\Framework\" & Ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(Ex.FileName).Name & ".dll"
+                    Dim filename2 As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(Ex.FileName).Name & ".dll"
                     If File.Exists(filename) Then
                         ' The framework copy is made only when the plugin folder does not already
                         ' hold the file and the user agrees. The host has to be restarted to pick
@@ -1493,6 +1493,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                     LogError.Write(Ex, Ex.Message)
                 End If
             Catch Ex As Exception
+                LogError.Write(Ex, "ToolKitDesigner")
             End Try
             Me.DialogResult = Windows.Forms.DialogResult.Ignore
             Me.Close()

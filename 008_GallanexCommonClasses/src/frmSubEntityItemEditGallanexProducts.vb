@@ -1660,8 +1660,8 @@ Public Class frmSubEntityItemEditGallanexProducts
                         ' The file name is the one reported in the exception. The DLL is copied
                         ' into Plugins only when it exists under the framework folder, is not
                         ' already in Plugins, and the user agrees. A restart is needed afterwards.
-                        Dim WinTempDll As String = "C:\Windows\Microsoft.NET\Framework\" & fex.GetType.Assembly.ImageRuntimeVersion & "\" & fex.FileName & ".dll"
-                        Dim ActDLL As String = Application.StartupPath & "\Plugins\" & fex.FileName & ".dll"
+                        Dim WinTempDll As String = "C:\Windows\Microsoft.NET\Framework\" & fex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(fex.FileName).Name & ".dll"
+                        Dim ActDLL As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(fex.FileName).Name & ".dll"
                         If System.IO.File.Exists(WinTempDll) Then
                             If Not System.IO.File.Exists(ActDLL) Then
                                 If MessageBox.Show("ERROR: Could not load file or assembly: " & fex.FileName & vbCr & "Microsoft framework files access was denied." & ControlChars.Cr & ControlChars.Cr & "Do you want to correct this other plug-ins behavior?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
@@ -1676,6 +1676,7 @@ Public Class frmSubEntityItemEditGallanexProducts
                         LogError.Write(fex, fex.Message)
                     End If
                 Catch ex As Exception
+                    LogError.Write(ex, "OpenDesigner")
                 End Try
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(PreferencesNetwork.PreferenceFolderShared & EntityName & "\MathFunctions.xml")
                 LayoutChanged(Me.CurrentLayoutFileName)
