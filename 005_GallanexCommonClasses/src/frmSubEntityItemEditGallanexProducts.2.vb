@@ -74,7 +74,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             Return _RememberLastPosition
         End Get
         Set(ByVal value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
 
         End Set
     End Property
@@ -493,7 +493,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
             ' Runs the folder check again. When the file already exists this costs only one
             ' File.Exists call.
-            If CurrentLayoutFileExists(CurrentLayoutFileName) Then
+            If CurrentLayoutFileName <> String.Empty AndAlso CurrentLayoutFileExists(CurrentLayoutFileName) Then
                 Dim oSync As FormLayoutSync
                 ' The sync object is used only for its constructor and is released straight away.
                 oSync = New FormLayoutSync(Me, CurrentLayoutFileName, True)

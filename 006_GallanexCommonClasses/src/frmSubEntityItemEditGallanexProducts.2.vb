@@ -116,7 +116,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
       Return Me._RememberLastPosition
     End Get
     Set(ByVal value As Boolean)
-      Me._RememberLastPosition = False
+      Me._RememberLastPosition = value
     End Set
   End Property
 
@@ -527,7 +527,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
   Private Sub PopulateControls()
     Try
-      If CurrentLayoutFileExists(Me.CurrentLayoutFileName) Then
+      If Me.CurrentLayoutFileName <> String.Empty AndAlso CurrentLayoutFileExists(Me.CurrentLayoutFileName) Then
         ' The FormLayoutSync object is built only for the work it does on this form, and its
         ' reference is dropped at once.
         Dim oFLS As New FormLayoutSync(Me, Me.CurrentLayoutFileName, True)

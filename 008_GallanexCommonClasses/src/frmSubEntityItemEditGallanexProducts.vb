@@ -133,7 +133,7 @@ Public Class frmSubEntityItemEditGallanexProducts
             Return _RememberLastPosition
         End Get
         Set(ByVal value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 
@@ -648,7 +648,7 @@ Public Class frmSubEntityItemEditGallanexProducts
     Private Sub PopulateControls()
         Try
             ' This check can copy defaults or open the designer again.
-            If CurrentLayoutFileExists(Me.CurrentLayoutFileName) Then
+            If Me.CurrentLayoutFileName <> String.Empty AndAlso CurrentLayoutFileExists(Me.CurrentLayoutFileName) Then
                 Dim objLayout As Gallanex.UI.Designer.FormLayoutSync
                 ' Constructing the sync object is the whole step that loads the layout into this
                 ' form; the instance is not kept.
