@@ -334,9 +334,9 @@ Public NotInheritable Class frmRunAllMathFunctions
     End Sub
     Private Sub MathFormulas_DoWork(args As BGArgs)
         ' Each subfolder of Gallanex\Toolkit under the workgroup path holds the formula files for
-        ' one table. This call is outside the Try below, so a missing Toolkit folder throws out of
-        ' the click handler.
-        Dim Directories As String() = Directory.GetDirectories(gHostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\Toolkit\")
+        ' one table. The list is read inside the Try below, so a missing Toolkit folder is reported
+        ' there.
+        Dim Directories As String() = Nothing
 
         Dim m As BGArgs = args
         Dim i As Integer = 0
@@ -358,6 +358,7 @@ Public NotInheritable Class frmRunAllMathFunctions
         ' This includes an unreadable XML file or a file with no tables.
         Try
             Dim CountErrors As Integer = 0
+            Directories = Directory.GetDirectories(gHostFramework.SupplementalFileManager.Workgroup.Path.ToString() & "\Gallanex\Toolkit\")
 
             For Each direct As String In Directories
                 Dim files As String() = Directory.GetFiles(direct, "*MathFunctions.xml")
@@ -653,6 +654,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                         ' This catch handles failures outside a single formula row
                                         ' for this opportunity, such as reading its contacts,
                                         ' companies or groups.
+                                        CountErrors += 1
                                         Dim fs1 As New StreamWriter(gStrPreferenceFolder & "MathLog.txt", True)
                                         fs1.WriteLine("Error - " & ex.Message & ": Math XML - " & IO.Path.GetFileName(fileCustom) & ": opportunity - " & c.Name)
                                         fs1.Close()
@@ -901,13 +903,8 @@ Public NotInheritable Class frmRunAllMathFunctions
                                                             fs1.Close()
                                                             fs1.Dispose()
                                                         End Try
-                                                        j += 1
-                                                        ' j advances here once per active formula row and
-                                                        ' again in the Finally below, so with 3 active
-                                                        ' formulas it grows by 4 per record. Example: 10
-                                                        ' records with 3 active rows each gives j = 12 after
-                                                        ' 3 records, and 12 / 10 * 100 = 120, which the cap
-                                                        ' holds at 100.
+                                                        ' j advances only in the Finally below, once per
+                                                        ' record, so this shows the current record's position.
                                                         pD = New Decimal(j / i * 100)
                                                         If pD > 100 Then
                                                             pD = New Decimal(100)
@@ -931,8 +928,7 @@ Public NotInheritable Class frmRunAllMathFunctions
                                     Finally
                                         gStrEntityMath = strTable
                                         j += 1
-                                        ' This is the same calculation as the other passes. The
-                                        ' cap at 100 covers the extra per-row steps counted above.
+                                        ' This is the same calculation as the other passes.
                                         Dim pD As Decimal = New Decimal(j / i * 100)
                                         If pD > 100 Then
                                             pD = New Decimal(100)
@@ -982,9 +978,9 @@ Public NotInheritable Class frmRunAllMathFunctions
     Private Sub UpdateUI()
         ' Index 2 is "None". Products can only be updated when some opportunities are chosen.
         chkUpdateProducts.Enabled = Not (cboOpportunities.SelectedIndex = 2)
-        ' Run is enabled when any of the four combos is not None. Custom-table selections are not
-        ' considered here.
-        If cboContact.Text.ToUpper = "None".ToUpper And cboCompanies.Text.ToUpper = "None".ToUpper And cboGroups.Text.ToUpper = "None".ToUpper And cboOpportunities.Text.ToUpper = "none".ToUpper Then
+        ' Run is enabled when any of the four combos is not None, or when the form was opened for
+        ' a custom table.
+        If cboContact.Text.ToUpper = "None".ToUpper And cboCompanies.Text.ToUpper = "None".ToUpper And cboGroups.Text.ToUpper = "None".ToUpper And cboOpportunities.Text.ToUpper = "none".ToUpper And gTableName <> ACTData.ACTTableName.TBL_CUSTOM Then
             btnRunMathForumals.Enabled = False
         Else
             btnRunMathForumals.Enabled = True
