@@ -77,6 +77,15 @@ Namespace CustomControls
             _ErrorProvider.BlinkRate = 1000
             _ErrorProvider.BlinkStyle = ErrorBlinkStyle.AlwaysBlink
         End Sub
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso HostApplication IsNot Nothing Then
+                RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
+                RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
         ''' <summary>
         ''' Reads the field's picklist. Editability follows the picklist, and intListType is 1 for a
         ''' multi-select list and 0 otherwise. Errors are logged and leave the earlier settings in
@@ -153,8 +162,8 @@ Namespace CustomControls
                                     Case ACTFieldType.Variant
                                         Me.Text = value.ToString
                                     Case Else
-                                        If value.Length > MaxLength And MaxLength <> 0 Then
-                                            Me.Text = value.Substring(0, MaxLength)
+                                        If value.ToString.Length > MaxLength And MaxLength <> 0 Then
+                                            Me.Text = value.ToString.Substring(0, MaxLength)
                                         Else
                                             Me.Text = value
                                         End If
@@ -227,6 +236,9 @@ Namespace CustomControls
                         If TypeOf value Is String Then 'if the contents is a string then just add it to the control value
                             If Not value = Nothing Then
                                 Me.Text = value
+                            ElseIf value = String.Empty Then
+                                Me.SelectedIndex = -1
+                                Me.Text = String.Empty
                             Else
                                 Select Case CType(ACTFieldDescriptor, MutableEntityFieldDescriptor).ACTFieldType
                                     Case ACTFieldType.CurrencyMultiCurrency
@@ -372,6 +384,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps exactly one handler on the source when the same
@@ -528,14 +543,17 @@ Namespace CustomControls
                             DropdownGetValue()
                         Case "COMPANY"
                             CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, HostFramework)
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "GROUP"
                             GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(value, HostFramework)
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                         Case "OPPORTUNITY"
                             OpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, value)
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             DropdownGetValue()
                     End Select

@@ -114,6 +114,15 @@ Public Class ComboBoxGallanex
         _ErrorProvider.BlinkRate = 1000
         _ErrorProvider.BlinkStyle = Windows.Forms.ErrorBlinkStyle.AlwaysBlink
     End Sub
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso HostApplication IsNot Nothing Then
+            RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
+            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
+            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
 
 #Region " Properties "
     ''' <summary>
@@ -243,8 +252,8 @@ Public Class ComboBoxGallanex
                                 Case Else
                                     'Catch the issue when the text is longer than the max length and u get an error
                                     'The changes made here are like change in the value length.
-                                    If value.Length > MaxLength And MaxLength <> 0 Then
-                                        Me.Text = value.Substring(0, MaxLength)
+                                    If value.ToString.Length > MaxLength And MaxLength <> 0 Then
+                                        Me.Text = value.ToString.Substring(0, MaxLength)
                                     Else
                                         Text = value
                                     End If
@@ -313,6 +322,9 @@ Public Class ComboBoxGallanex
                     If TypeOf value Is String Then
                         If Not value = Nothing Then
                             Me.Text = value
+                        ElseIf value = String.Empty Then
+                            Me.SelectedIndex = -1
+                            Me.Text = String.Empty
                         Else
                             Select Case DirectCast(ACTFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).ACTFieldType
                                 Case FieldDataType.Currency
@@ -489,6 +501,9 @@ Public Class ComboBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
+            End If
             _EntityBindingSource = value
             If value IsNot Nothing Then
                 ' Removing before adding means that assigning the same source twice does not
@@ -580,14 +595,17 @@ Public Class ComboBoxGallanex
                         DropdownGetValue()
                     Case "COMPANY"
                         CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, HostFramework)
+                        RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                         AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                         DropdownGetValue()
                     Case "GROUP"
                         GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(value, HostFramework)
+                        RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                         AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
                         DropdownGetValue()
                     Case "OPPORTUNITY"
                         OpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, value)
+                        RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                         AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                         DropdownGetValue()
                 End Select

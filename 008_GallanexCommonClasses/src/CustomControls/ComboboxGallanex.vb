@@ -179,8 +179,8 @@ Namespace CustomControls
                                     ' A MaxLength of 0 means no limit. Otherwise the text is cut
                                     ' to MaxLength, so a limit of 5 turns "Hello world" into
                                     ' "Hello".
-                                    If value.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
-                                        Me.Text = value.Substring(0, Me.MaxLength)
+                                    If value.ToString.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
+                                        Me.Text = value.ToString.Substring(0, Me.MaxLength)
                                     Else
                                         Me.Text = value
                                     End If
@@ -392,6 +392,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = Value
                 If (Value Is Nothing = False) Then
                     ' Removing before adding keeps exactly one handler attached when the same
