@@ -106,6 +106,9 @@ Public Class TextBoxCurrencyGallanex : Inherits System.Windows.Forms.MaskedTextB
         _ErrorProvider.BlinkRate = 1000
         _ErrorProvider.BlinkStyle = ErrorBlinkStyle.AlwaysBlink
     End Sub
+    Private Sub Me_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        _ErrorProvider.Dispose()
+    End Sub
     Private Sub Me_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' Only digits, the minus sign and the culture's number decimal and group separators can be
         ' typed. Currency symbols and parentheses come in only through the Value setter.
@@ -209,6 +212,7 @@ Public Class TextBoxCurrencyGallanex : Inherits System.Windows.Forms.MaskedTextB
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = Value
             If Not Value Is Nothing Then
                 ' Removing before adding keeps a single subscription when the same source is
@@ -475,7 +479,9 @@ Public Class TextBoxCurrencyGallanex : Inherits System.Windows.Forms.MaskedTextB
                 e.Handled = True
             End If
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                Clipboard.SetText(Me.SelectedText)
+                If Me.SelectedText <> String.Empty Then
+                    Clipboard.SetText(Me.SelectedText)
+                End If
                 ' The caret returns to where the removed selection began.
                 Dim TempPos As Integer = Me.SelectionStart
                 If Not Me.SelectedText.Length = 0 Then

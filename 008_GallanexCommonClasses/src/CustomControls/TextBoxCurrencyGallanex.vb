@@ -52,6 +52,9 @@ Namespace CustomControls
             _ErrorProvider.BlinkRate = 1000
             _ErrorProvider.BlinkStyle = ErrorBlinkStyle.AlwaysBlink
         End Sub
+        Private Sub Me_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+            _ErrorProvider.Dispose()
+        End Sub
 
         <Browsable(False)> Public ReadOnly Property ACTPropertyName() As String
             Get
@@ -182,6 +185,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As System.Windows.Forms.BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps one subscription when the same source is
@@ -425,7 +429,9 @@ Namespace CustomControls
                 End If
                 If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
                     'CTRL+X Handler
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     ' The caret position is saved before the text changes, because assigning Text
                     ' moves the caret.
                     Dim CurrentIndex As Integer = Me.SelectionStart
