@@ -66,7 +66,11 @@ Namespace CustomControls
                         ' filled for the mask to count as complete. For example, ilength 3 gives
                         ' "&&&".
                         Me.Mask = "".PadLeft(ilength, "&"c)
-                    Case FieldDataType.Accrual, FieldDataType.Float, FieldDataType.Lookup, FieldDataType.Percentage, FieldDataType.ListLongText
+                    Case FieldDataType.Accrual, FieldDataType.Float, FieldDataType.Percentage
+                        ' 'C' accepts any character and may be left blank, so a decimal separator
+                        ' can be typed.
+                        Me.Mask = "".PadLeft(ilength, "C"c)
+                    Case FieldDataType.Lookup, FieldDataType.ListLongText
                         Me.Mask = "".PadLeft(ilength, "#"c)
                     ' These types keep whatever mask is already set.
                     Case FieldDataType.LongText
@@ -310,6 +314,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
 
                 If value IsNot Nothing Then
@@ -590,8 +595,8 @@ Namespace CustomControls
 
                 If _CustomFieldDescriptor IsNot Nothing Then
                     ' Trim makes a value of only spaces count as empty, so such a field is flagged
-                    ' like a blank one.
-                    If _CustomFieldDescriptor.AllowEmpty = False And Me.Text.Trim = "" Then
+                    ' like a blank one. The mask's literals (the "/" of a date) don't count.
+                    If _CustomFieldDescriptor.AllowEmpty = False And If(Me.MaskedTextProvider Is Nothing, Me.Text, Me.MaskedTextProvider.ToString(False, False)).Trim = "" Then
                         Me._ErrorProvider.SetError(Me, "Field can not be empty.")
                     End If
                 End If
@@ -733,13 +738,8 @@ Namespace CustomControls
                 End If
                 'Paste
                 If e.KeyCode = Keys.V And e.Modifiers = Keys.Control Then
-                    'now handle pasting text into textbox when it has a mask or promptchar
-                    Me.Text = Clipboard.GetText
-
-                    ' KeyUp runs after the keystroke, so the pasted clipboard text has replaced
-                    ' the whole Text, not only the selection or the caret position. The caret is
-                    ' then put at its end.
-                    Me.SelectionStart = Me.Text.Length
+                    ' KeyUp runs after the keystroke: the box has already pasted the clipboard text
+                    ' at the caret, replacing any selection, so the text is left as it is.
                     e.Handled = True
                 End If
 
@@ -754,9 +754,11 @@ Namespace CustomControls
 
                 'cut
                 If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                    ' Clipboard.SetText throws on an empty string, so Ctrl+X with nothing selected
-                    ' ends in the catch below and is only logged.
-                    Clipboard.SetText(Me.SelectedText)
+                    ' Clipboard.SetText throws on an empty string, so nothing selected puts
+                    ' nothing on the clipboard.
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     Dim i As Integer = Me.SelectionStart
 
                     If Me.SelectedText.Length <> 0 Then

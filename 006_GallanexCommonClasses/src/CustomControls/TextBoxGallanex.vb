@@ -53,11 +53,15 @@ Public Class TextBoxGallanex
                     Me.Mask = "".PadLeft(ilength, "&"c)
 
                 Case Framework.Database.FieldDataType.Integer,
-                    Framework.Database.FieldDataType.Double,
-                    Framework.Database.FieldDataType.Decimal,
-                    Framework.Database.FieldDataType.Number,
-                    Framework.Database.FieldDataType.SDouble
+                    Framework.Database.FieldDataType.Number
                     Me.Mask = "".PadLeft(ilength, "#"c)
+
+                Case Framework.Database.FieldDataType.Double,
+                    Framework.Database.FieldDataType.Decimal,
+                    Framework.Database.FieldDataType.SDouble
+                    ' 'C' accepts any character and may be left blank, so a decimal separator
+                    ' can be typed.
+                    Me.Mask = "".PadLeft(ilength, "C"c)
 
                 Case Framework.Database.FieldDataType.TextLowercase
 
@@ -635,6 +639,7 @@ Public Class TextBoxGallanex
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             Me._EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Remove before Add keeps one CurrentItemChanged subscription on the given source,
@@ -936,7 +941,7 @@ Public Property ACTSecurity() As String
 
             If Not _CustomFieldDescriptor Is Nothing Then
                 ' Text that is only whitespace counts as empty.
-                If _CustomFieldDescriptor.AllowEmpty = False And Me.Text.Trim = "" Then
+                If _CustomFieldDescriptor.AllowEmpty = False And If(Me.MaskedTextProvider Is Nothing, Me.Text, Me.MaskedTextProvider.ToString(False, False)).Trim = "" Then
                     _ErrorProvider.SetError(Me, "Field can not be empty.")
                 End If
             End If
@@ -1118,11 +1123,9 @@ Public Property ACTSecurity() As String
 
             End If
 
-            ' Modifiers must equal Control exactly, so Ctrl+Shift+V is not handled here. The
-            ' pasted text replaces the whole content rather than inserting at the caret.
+            ' Modifiers must equal Control exactly, so Ctrl+Shift+V is not handled here. The box
+            ' has already pasted at the caret, replacing any selection, so the text is left as it is.
             If e.KeyCode = Keys.V And e.Modifiers = Keys.Control Then
-                Text = Clipboard.GetText
-                Me.SelectionStart = Text.Length
                 e.Handled = True
 
             End If
@@ -1141,7 +1144,7 @@ Public Property ACTSecurity() As String
 
             If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
 
-                Clipboard.SetText(SelectedText)
+                If SelectedText <> String.Empty Then Clipboard.SetText(SelectedText)
                 ' The caret position is saved before Text is reassigned, because setting Text
                 ' moves it.
                 Dim sellocation As Integer = SelectionStart

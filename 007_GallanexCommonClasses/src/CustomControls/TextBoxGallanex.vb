@@ -136,6 +136,7 @@ Public Class TextBoxCurrencyGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If value Is Nothing = False Then
                 ' Removing before adding keeps a single subscription when the same source is
@@ -588,6 +589,7 @@ Public Property EntityBindingSource() As BindingSource
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If value Is Nothing = False Then
                 ' Removing before adding keeps a single subscription when the same source is

@@ -291,6 +291,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Removing before adding means assigning the same source twice still leaves a
@@ -517,9 +518,10 @@ Namespace CustomControls
                 End If
 
                 If Me._CustomFieldDescriptor IsNot Nothing Then
-                    ' Text is trimmed, so whitespace-only text counts as empty. A field that
-                    ' allows empty values never shows the icon.
-                    If Me._CustomFieldDescriptor.AllowEmpty = False And Me.Text.Trim = "" Then
+                    ' Text is trimmed, so whitespace-only text counts as empty; the mask's literals
+                    ' (the "/" of a date) don't count. A field that allows empty values never shows
+                    ' the icon.
+                    If Me._CustomFieldDescriptor.AllowEmpty = False And If(Me.MaskedTextProvider Is Nothing, Me.Text, Me.MaskedTextProvider.ToString(False, False)).Trim = "" Then
                         Me._ErrorProvider.SetError(Me, "Field can not be empty.")
                     End If
                 End If
@@ -646,12 +648,10 @@ Namespace CustomControls
                     Return
                 End If
 
-                ' Modifiers must be exactly Control, so Ctrl+Shift+V does not match. Paste
-                ' replaces the whole text, not only the selection, and leaves the caret at the
-                ' end.
+                ' Modifiers must be exactly Control, so Ctrl+Shift+V does not match. The box has
+                ' already pasted at the caret, replacing any selection, so the text is left as it
+                ' is.
                 If e.KeyCode = System.Windows.Forms.Keys.V And e.Modifiers = System.Windows.Forms.Keys.Control Then
-                    Me.Text = Clipboard.GetText
-                    Me.SelectionStart = Me.Text.Length
                     e.Handled = True
                 End If
 
@@ -665,7 +665,9 @@ Namespace CustomControls
                 End If
 
                 If e.KeyCode = System.Windows.Forms.Keys.X And e.Modifiers = System.Windows.Forms.Keys.Control Then
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     ' Saved before the text is rewritten so the caret can go back where the
                     ' selection started.
                     Dim _startIndex As Integer = Me.SelectionStart
