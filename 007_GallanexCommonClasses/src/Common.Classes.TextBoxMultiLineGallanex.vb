@@ -229,6 +229,7 @@ Namespace CustomControls
 				Return _EntityBindingSource
 			End Get
 			Set(ByVal value As BindingSource)
+				If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
 				_EntityBindingSource = value
 
 				'If the BindingSource isn't Nothing, register the events

@@ -237,6 +237,7 @@ Namespace CustomControls
 
 			End Get
 			Set(value As BindingSource)
+				If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
 				_EntityBindingSource = value
 				If value IsNot Nothing Then
 					' Removing before adding keeps the handler from being attached twice when the
@@ -541,11 +542,8 @@ Namespace CustomControls
 
                 'First, handle the CTRL+V situation.
                 If e.KeyCode = Keys.V And e.Modifiers = Keys.Control Then
-                    ' Paste replaces the whole contents with the clipboard text instead of
-                    ' inserting at the caret, then moves the caret to the end. A clipboard holding
-                    ' no text leaves the box empty.
-                    Text = Clipboard.GetText()
-                    Me.SelectionStart = Me.Text.Length
+                    ' KeyUp runs after the keystroke: the box has already pasted the clipboard text
+                    ' at the caret, replacing any selection, so the text is left as it is.
                     e.Handled = True
                 End If
 
@@ -561,9 +559,11 @@ Namespace CustomControls
 
                 'Third, handle the CTRL+X situation.
                 If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                    ' There is no empty-selection check here. Clipboard.SetText throws on empty
-                    ' text, the Catch below logs it, and the text stays unchanged.
-                    Clipboard.SetText(Me.SelectedText)
+                    ' Clipboard.SetText throws on empty text, so nothing selected puts nothing on
+                    ' the clipboard.
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     Dim lngSelectionStart As Integer = Me.SelectionStart
                     ' The caret then goes back to where the selection started.
                     Me.Text = Text.Remove(Me.SelectionStart, Me.SelectionLength)
@@ -654,6 +654,7 @@ Namespace CustomControls
 
             End Get
             Set(value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Removing before adding keeps the handler from being attached twice when the

@@ -163,6 +163,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Remove before add keeps EntityChanged attached once for a reassigned source.
@@ -401,11 +402,9 @@ Namespace CustomControls
                     Exit Sub
                 End If
 
-                ' Ctrl+V replaces the whole text with the clipboard text and puts the caret at the
-                ' end.
+                ' The box has already pasted at the caret on Ctrl+V, replacing any selection, so
+                ' the text is left as it is.
                 If (e.KeyCode = Keys.V) And (e.Modifiers = Keys.Control) Then
-                    Me.Text = Clipboard.GetText()
-                    Me.SelectionStart = Me.Text.Length
                     e.Handled = True
                 End If
                 If (e.KeyCode = Keys.C) And (e.Modifiers = Keys.Control) Then
@@ -415,7 +414,7 @@ Namespace CustomControls
                     e.Handled = True
                 End If
                 If (e.KeyCode = Keys.X) And (e.Modifiers = Keys.Control) Then
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then Clipboard.SetText(Me.SelectedText)
                     Dim start = Me.SelectionStart
                     Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
                     Me.SelectionStart = start

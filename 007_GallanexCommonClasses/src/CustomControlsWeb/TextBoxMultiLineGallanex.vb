@@ -283,6 +283,7 @@ Public Class TextBoxMultiLineGallanex
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Detaching before attaching leaves a single subscription if the same source

@@ -257,6 +257,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
 
                 If value IsNot Nothing Then
@@ -617,10 +618,8 @@ Namespace CustomControls
                 End If
 
                 If e.KeyCode = Keys.V And e.Modifiers = Keys.Control Then
-                    ' Paste replaces the whole content with the clipboard text instead of
-                    ' inserting it at the caret, then places the caret at the end.
-                    Me.Text = System.Windows.Forms.Clipboard.GetText()
-                    Me.SelectionStart = Me.Text.Length
+                    ' KeyUp runs after the keystroke: the box has already pasted the clipboard text
+                    ' at the caret, replacing any selection, so the text is left as it is.
                     e.Handled = True
                 End If
 
