@@ -242,6 +242,7 @@ Namespace CustomControls
         <Browsable(False)>
         Public Property EntityBindingSource As System.Windows.Forms.BindingSource
             Set(value As System.Windows.Forms.BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 ' Removing before adding keeps a single subscription when the same source is
                 ' assigned again.
@@ -478,7 +479,9 @@ Namespace CustomControls
 
                 If e.KeyCode = System.Windows.Forms.Keys.X And e.Modifiers = Keys.Control Then
 
-                    System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                    If Not Me.SelectedText = String.Empty Then
+                        System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                    End If
                     ' The caret position is saved so it can be put back after the text is
                     ' rewritten.
                     Dim selidx = Me.SelectionStart

@@ -676,7 +676,9 @@ Namespace CustomControls
                     e.Handled = True
                 End If
                 If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     Dim sst As Integer = Me.SelectionStart
                     If SelectedText.Length <> 0 Then
                         Me.Text = Me.Text.Remove(SelectionStart, SelectionLength)
@@ -730,7 +732,9 @@ Namespace CustomControls
                     e.Handled = True
                 End If
                 If e.KeyCode = Keys.X And e.Modifiers = Keys.Control Then
-                    Clipboard.SetText(Me.SelectedText)
+                    If Me.SelectedText <> String.Empty Then
+                        Clipboard.SetText(Me.SelectedText)
+                    End If
                     Dim sst As Integer = Me.SelectionStart
                     If SelectedText.Length <> 0 Then
                         Me.Text = Me.Text.Remove(SelectionStart, SelectionLength)

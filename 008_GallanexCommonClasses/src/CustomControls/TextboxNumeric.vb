@@ -227,6 +227,7 @@ Public Class TextBoxNumericGallanex
             Return _EntityBindingSource
         End Get
         Set(value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing the handler before adding it keeps it registered once when the same
@@ -507,7 +508,9 @@ Public Class TextBoxNumericGallanex
 
             End If
             If e.KeyCode = System.Windows.Forms.Keys.X And e.Modifiers = Keys.Control Then
-                System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                If Not Me.SelectedText = String.Empty Then
+                    System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                End If
                 Dim selStart As Integer = Me.SelectionStart
                 If (Me.SelectedText.Length() <> 0) Then
                     Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
@@ -560,7 +563,9 @@ Public Class TextBoxDecimalGallanex
 
             End If
             If e.KeyCode = System.Windows.Forms.Keys.X And e.Modifiers = Keys.Control Then
-                System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                If Not Me.SelectedText = String.Empty Then
+                    System.Windows.Forms.Clipboard.SetText(Me.SelectedText)
+                End If
                 Dim selStart As Integer = Me.SelectionStart
                 If (Me.SelectedText.Length() <> 0) Then
                     Me.Text = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
