@@ -54,7 +54,7 @@ Partial Public Class usrViewGeneric
 
 #End Region
 
-    Friend Sub RefreshList()
+    Public Sub RefreshList()
 
         If ParentForm Is Nothing Then Exit Sub
 
