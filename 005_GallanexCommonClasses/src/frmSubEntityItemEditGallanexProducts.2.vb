@@ -543,10 +543,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             End If
         Catch FormatEx As FormatException
             If MessageBox.Show(FormatEx.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
-                ' Only the bindings of top-level controls are cleared. Controls nested in
-                ' containers keep theirs.
+                ' All controls lose their bindings here, nested controls included.
                 For Each cCtl As Control In Me.Controls
-                    cCtl.DataBindings.Clear()
+                    ClearDataBindings(cCtl)
                 Next
                 Try
                     MyBase.Show()

@@ -85,10 +85,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
         Catch exFormat As FormatException
             If MessageBox.Show(exFormat.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Error, System.Windows.Forms.MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
 
-                ' Only top-level controls lose their bindings here; bindings on nested
-                ' controls stay.
+                ' All controls lose their bindings here, nested controls included.
                 For Each ctr As Control In Me.Controls
-                    ctr.DataBindings.Clear()
+                    ClearDataBindings(ctr)
                 Next
                 Try
                     Me.ShowDialog()
@@ -190,17 +189,13 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                 e.Cancel = False
                 'Set OLE Object Hook
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
-                Exit Sub
-            End If
-
             'Standard flow
-            If SaveChanges() = True Then
+            ElseIf SaveChanges() = True Then
                 e.Cancel = False
                 'Set OLE Object Hook
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 'This call will clean up values for MathFunctions
                 Me.CalculateMathFunctions(MathMode.FormClose)
-                Exit Sub
             Else
                 ' A failed save keeps the form open so the user can correct the data.
                 e.Cancel = True
@@ -275,6 +270,13 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
         End Try
 
 
+    End Sub
+
+    Private Sub ClearDataBindings(ByVal ctr As Control)
+        ctr.DataBindings.Clear()
+        For Each c As Control In ctr.Controls
+            ClearDataBindings(c)
+        Next
     End Sub
 
 

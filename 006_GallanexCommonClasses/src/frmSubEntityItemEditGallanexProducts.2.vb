@@ -575,11 +575,11 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
         MyBase.Show()
       End If
     Catch fe As System.FormatException
-      ' Answering Yes clears the bindings of the top-level controls and shows the form without
+      ' Answering Yes clears the bindings of all controls and shows the form without
       ' data. Answering No leaves the form unshown.
       If MessageBox.Show(fe.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
         For Each cControl As Control In Me.Controls
-          cControl.DataBindings.Clear()
+          ClearDataBindings(cControl)
         Next
         Try
           MyBase.Show()

@@ -102,13 +102,12 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             End If
 
         Catch ex As FormatException
-            ' Choosing Yes clears the bindings of the top-level controls and opens the form a
-            ' second time.
+            ' Choosing Yes clears the bindings of all controls and opens the form a second time.
             If (MessageBox.Show(ex.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes) Then
 
                 'Clear all bindings
                 For Each item As Control In Me.Controls
-                    item.DataBindings.Clear()
+                    ClearDataBindings(item)
                 Next
 
                 Try
@@ -141,6 +140,13 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
         Return DialogResult.Cancel
 
     End Function
+
+    Private Sub ClearDataBindings(ByVal item As Control)
+        item.DataBindings.Clear()
+        For Each child As Control In item.Controls
+            ClearDataBindings(child)
+        Next
+    End Sub
 
     Private Sub ResetLocation()
 
@@ -202,13 +208,11 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             ElseIf Me.DialogResult = DialogResult.Cancel Then
                 e.Cancel = False
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
-                Exit Sub
             Else
                 If SaveChanges() Then
                     e.Cancel = False
                     RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                     CalculateMathFunctions(MathMode.FormClose)
-                    Exit Sub
                 Else
                     ' A failed save keeps the dialog open so the entry can be corrected.
                     e.Cancel = True

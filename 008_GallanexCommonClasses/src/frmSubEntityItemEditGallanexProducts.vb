@@ -697,7 +697,7 @@ Public Class frmSubEntityItemEditGallanexProducts
         Catch ex As FormatException
             If MessageBox.Show(ex.Message & ControlChars.Cr & ControlChars.Cr & "You can make changes in the designer to correct this issue." & ControlChars.Cr & ControlChars.Cr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 For Each ctrControl As Control In Me.Controls
-                    ctrControl.DataBindings.Clear()
+                    ClearDataBindings(ctrControl)
                 Next
                 Try
                     Me.Show()
@@ -763,7 +763,7 @@ Public Class frmSubEntityItemEditGallanexProducts
         Catch ex As FormatException
             If MessageBox.Show(ex.Message & ControlChars.Cr & ControlChars.Cr & "You can make changes in the designer to correct this issue." & ControlChars.Cr & ControlChars.Cr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 For Each ctrControl As Control In Me.Controls
-                    ctrControl.DataBindings.Clear()
+                    ClearDataBindings(ctrControl)
                 Next
                 Try
                     Me.ShowDialog()
@@ -826,13 +826,11 @@ Public Class frmSubEntityItemEditGallanexProducts
             ElseIf Me.DialogResult = DialogResult.Cancel Then
                 e.Cancel = False
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
-                Exit Sub
             ElseIf SaveChanges() Then
                 e.Cancel = False
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 ' Close-time formulas run after the save and after the close event is raised.
                 CalculateMathFunctions(MathMode.FormClose)
-                Exit Sub
             Else
                 e.Cancel = True
             End If
@@ -842,8 +840,7 @@ Public Class frmSubEntityItemEditGallanexProducts
 
         'Save Size and Location
         Try
-            ' Reached only when the close was refused because the save failed, or after a logged
-            ' exception. Every other branch exits first.
+            ' Skipped only for Abort (a declined cancel), which exits above.
             Dim strPrefixForDefaultName As String = Me.Name & "_" & EntityName
             Preferences_Entity.SetValue(strPrefixForDefaultName & ".X", Me.Location.X)
             Preferences_Entity.SetValue(strPrefixForDefaultName & ".Y", Me.Location.Y)
@@ -896,6 +893,13 @@ Public Class frmSubEntityItemEditGallanexProducts
         Catch ex As Exception
             LogError.Write(ex, "UnBindControls")
         End Try
+    End Sub
+
+    Private Sub ClearDataBindings(ByVal ctrControl As Control)
+        ctrControl.DataBindings.Clear()
+        For Each ctrChild As Control In ctrControl.Controls
+            ClearDataBindings(ctrChild)
+        Next
     End Sub
 
     ''' <summary>
