@@ -58,7 +58,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                             ' from the stripped text, ahead of and regardless of its field
                             ' type.
                             If strControlACTField.ToUpper = "DISCOUNT" Then
-                                strProductField.SetValue(EntityBindingSource.Current, Convert.ToDecimal(StripNonNumeric(cControl.Text)))
+                                Dim strDiscountText As String = StripNonNumeric(cControl.Text)
+                                strProductField.SetValue(EntityBindingSource.Current, If(strDiscountText = String.Empty, 0D, Convert.ToDecimal(strDiscountText)))
                             Else
 
                                 Select Case strProductField.ACTFieldType

@@ -39,10 +39,10 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                     If FieldDescriptor IsNot Nothing Then
                         ' Discount is matched case-insensitively and handled before the type
                         ' switch. Its text is stripped of non-numeric characters and converted to
-                        ' Decimal. If the remaining text is not a number, the conversion throws
-                        ' and the Catch below reports it.
+                        ' Decimal; an empty text is saved as 0.
                         If ACTField.ToUpper = "DISCOUNT" Then
-                            FieldDescriptor.SetValue(EntityBindingSource.Current, System.Convert.ToDecimal(Gallanex.Common.Utilities.Strings.StripNonNumeric(cControl.Text)))
+                            Dim strDiscount As String = Gallanex.Common.Utilities.Strings.StripNonNumeric(cControl.Text)
+                            FieldDescriptor.SetValue(EntityBindingSource.Current, If(strDiscount = String.Empty, 0D, System.Convert.ToDecimal(strDiscount)))
                         Else
                             Select Case FieldDescriptor.ACTFieldType
                                 Case Database.FieldDataType.DateTime, Database.FieldDataType.Date, Database.FieldDataType.Time
