@@ -62,14 +62,14 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         iFoundFlag = 1
                     ElseIf oRowFunction("Formula").ToUpper.indexof("[" & sFieldName.ToUpper.Trim & "]") <> -1 Then
                         iFoundFlag = 1
-                    ElseIf oRowFunction("Formula").ToUpper.indexof("." & oFieldDesc.Alias.ToUpper.Trim) <> -1 Then
+                    ElseIf oFieldDesc IsNot Nothing AndAlso oRowFunction("Formula").ToUpper.indexof("." & oFieldDesc.Alias.ToUpper.Trim) <> -1 Then
                         iFoundFlag = 1
                     ElseIf oRowFunction("Formula").ToUpper.indexof(".PRODUCT " & sFieldName.ToUpper.Trim) <> -1 Then
                         iFoundFlag = 1
                     Else
                         ' For these fields a formula may name the display name instead of the
                         ' alias, so that form is also accepted.
-                        If oFieldDesc.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDesc.Alias = "UNIT_COST" Then
+                        If oFieldDesc IsNot Nothing AndAlso (oFieldDesc.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDesc.Alias = "UNIT_COST") Then
                             If oRowFunction("Formula").ToUpper.indexof("." & oFieldDesc.DisplayName.ToUpper.Trim) <> -1 Then
                                 iFoundFlag = 1
                             End If
@@ -80,9 +80,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                     ' one active function ends as 0.
                     If oRowFunction("resultfield").toupper.indexof("[" & sFieldName.ToUpper.Trim & "]") <> -1 Then
                         iFoundFlag = 0
-                    ElseIf oRowFunction("resultfield").toupper.indexof("[" & oFieldDesc.DisplayName.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oFieldDesc IsNot Nothing AndAlso oRowFunction("resultfield").toupper.indexof("[" & oFieldDesc.DisplayName.ToUpper.Trim & "]") <> -1 Then
                         iFoundFlag = 0
-                    ElseIf oRowFunction("resultfield").toupper.indexof("[" & oFieldDesc.Alias.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oFieldDesc IsNot Nothing AndAlso oRowFunction("resultfield").toupper.indexof("[" & oFieldDesc.Alias.ToUpper.Trim & "]") <> -1 Then
                         iFoundFlag = 0
                     End If
 
@@ -411,8 +411,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         ' ImageRuntimeVersion of the core library gives the framework folder. For
                         ' example, "v4.0.30319" yields
                         ' C:\Windows\Microsoft.NET\Framework\v4.0.30319\<FileName>.dll.
-                        Dim strOriginalFile As String = "C:\Windows\Microsoft.NET\Framework\" & pError.GetType.Assembly.ImageRuntimeVersion & "\" & pError.FileName & ".dll"
-                        Dim strCopyFile As String = Application.StartupPath & "\Plugins\" & pError.FileName & ".dll"
+                        Dim strAssemblyName As String = New AssemblyName(pError.FileName).Name
+                        Dim strOriginalFile As String = "C:\Windows\Microsoft.NET\Framework\" & pError.GetType.Assembly.ImageRuntimeVersion & "\" & strAssemblyName & ".dll"
+                        Dim strCopyFile As String = Application.StartupPath & "\Plugins\" & strAssemblyName & ".dll"
 
                         ' A copy is made only when the framework file exists, the plug-in folder
                         ' lacks it, and the user answers Yes. A restart is asked for because an
@@ -445,7 +446,11 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
                 Catch ex As Exception
 
-                    ' Do nothing
+                    LogError.Write(ex, "OpenDesigner:ShowDialog")
+
+                Finally
+
+                    designer.Dispose()
 
                 End Try
 

@@ -63,14 +63,14 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         iReturn = 1
                     ElseIf oRow.Item("Formula").ToUpper.indexof("[" & sFieldName.ToUpper.Trim & "]") <> -1 Then
                         iReturn = 1
-                    ElseIf oRow.Item("Formula").ToUpper.indexof("." & oFieldDescriptor.Alias.ToUpper.Trim) <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso oRow.Item("Formula").ToUpper.indexof("." & oFieldDescriptor.Alias.ToUpper.Trim) <> -1 Then
                         iReturn = 1
                     ElseIf oRow.Item("Formula").ToUpper.indexof(".PRODUCT " & sFieldName.ToUpper.Trim) <> -1 Then
                         iReturn = 1
                     Else
                         ' Only these three fields may also match on their display name after a
                         ' dot. Other fields need their name or their alias to match.
-                        If oFieldDescriptor.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDescriptor.Alias = "UNIT_COST" Then
+                        If oFieldDescriptor IsNot Nothing AndAlso (oFieldDescriptor.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDescriptor.Alias = "UNIT_COST") Then
                             If oRow.Item("Formula").ToUpper.indexof("." & oFieldDescriptor.DisplayName.ToUpper.Trim) <> -1 Then
                                 iReturn = 1
                             End If
@@ -82,9 +82,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         ' The result check runs after the input check on the same row, so a
                         ' field that is both an input and the result of one formula gets 0.
                         iReturn = 0
-                    ElseIf oRow.Item("resultfield").toupper.indexof("[" & oFieldDescriptor.DisplayName.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso oRow.Item("resultfield").toupper.indexof("[" & oFieldDescriptor.DisplayName.ToUpper.Trim & "]") <> -1 Then
                         iReturn = 0
-                    ElseIf oRow.Item("resultfield").toupper.indexof("[" & oFieldDescriptor.Alias.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso oRow.Item("resultfield").toupper.indexof("[" & oFieldDescriptor.Alias.ToUpper.Trim & "]") <> -1 Then
                         iReturn = 0
                     End If
                 Else
@@ -426,8 +426,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         ' FileLoadException, for example "v4.0.30319", which gives the
                         ' framework folder name.
                         Dim sOriginalFile As String = "C:\Windows\Microsoft.NET\Framework\" & Fex.GetType.Assembly.ImageRuntimeVersion & "\" & _
-                            Fex.FileName & ".dll"
-                        Dim sCopyTarget As String = Application.StartupPath & "\Plugins\" & Fex.FileName & ".dll"
+                            New System.Reflection.AssemblyName(Fex.FileName).Name & ".dll"
+                        Dim sCopyTarget As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(Fex.FileName).Name & ".dll"
                         If IO.File.Exists(sOriginalFile) Then
                             If Not IO.File.Exists(sCopyTarget) Then
                                 If MessageBox.Show("ERROR: Could not load file or assembly: " & Fex.FileName & vbCrLf & _
@@ -446,7 +446,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                         LogError.Write(Fex, Fex.Message)
                     End If
                 Catch ex As Exception
-                    'do nothing... we did not load a form
+                    LogError.Write(ex, "OpenDesigner:ShowDialog")
+                Finally
+                    frmDesigner.Dispose()
                 End Try
 
 

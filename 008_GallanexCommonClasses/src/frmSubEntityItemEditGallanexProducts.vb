@@ -1681,6 +1681,8 @@ Public Class frmSubEntityItemEditGallanexProducts
                     End If
                 Catch ex As Exception
                     LogError.Write(ex, "OpenDesigner")
+                Finally
+                    di.Dispose()
                 End Try
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(PreferencesNetwork.PreferenceFolderShared & EntityName & "\MathFunctions.xml")
                 LayoutChanged(Me.CurrentLayoutFileName)
