@@ -293,11 +293,14 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
             Dim oColor As Color = Me.BackColor
             Me.BackColor = Color.White
-            Application.DoEvents()
-            PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            usrPanelNavBar.Visible = True
-            Me.BackColor = oColor
+            Try
+                Application.DoEvents()
+                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                usrPanelNavBar.Visible = True
+                Me.BackColor = oColor
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
@@ -340,7 +343,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                 ' Bindings are removed before disposal so no binding still points at a disposed
                 ' control.
                 UnBindControls()
-                For Each oControl As Control In Controls
+                Dim oControls(Controls.Count - 1) As Control
+                Controls.CopyTo(oControls, 0)
+                For Each oControl As Control In oControls
                     oControl.Dispose()
                 Next
                 Controls.Clear()

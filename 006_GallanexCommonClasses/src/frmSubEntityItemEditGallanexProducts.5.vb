@@ -274,20 +274,22 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
             ' DoEvents lets the form repaint with the toolbars hidden and the white background
             ' before PrintForm captures it. Without it, the old look can end up in the printout.
-            Application.DoEvents()
+            Try
+                Application.DoEvents()
 
-            ' CompatibleModeClientAreaOnly prints only the client area, without the title bar and
-            ' borders.
-            PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+                ' CompatibleModeClientAreaOnly prints only the client area, without the title bar and
+                ' borders.
+                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If (FindControlByName("usrDesignerToolbar", Me) IsNot Nothing) Then
+                    FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
 
-            If (FindControlByName("usrDesignerToolbar", Me) IsNot Nothing) Then
-                FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
+                usrPanelNavBar.Visible = True
 
-            usrPanelNavBar.Visible = True
-
-            ' Reset the Backcolor.
-            Me.BackColor = CurrentBkColor
+                ' Reset the Backcolor.
+                Me.BackColor = CurrentBkColor
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
@@ -412,8 +414,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                 UnBindControls()
 
                 ' Hide and remove all controls from form.
-                For Each c As Control In Me.Controls
-                    c.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
                 Me.Controls.Clear()
 

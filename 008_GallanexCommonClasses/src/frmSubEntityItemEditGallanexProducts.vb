@@ -1898,15 +1898,17 @@ Public Class frmSubEntityItemEditGallanexProducts
 
             BackColor = Color.White
 
-            System.Windows.Forms.Application.DoEvents()
-            PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Try
+                System.Windows.Forms.Application.DoEvents()
+                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
 
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
-
-            Me.usrPanelNavBar.Visible = True
-            BackColor = bkColor
+                Me.usrPanelNavBar.Visible = True
+                BackColor = bkColor
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
@@ -1955,8 +1957,8 @@ Public Class frmSubEntityItemEditGallanexProducts
                 Me.CurrentLayoutFileName = LayoutFileNameAndPath
                 UnBindControls()
 
-                For Each cControl As Control In Me.Controls
-                    cControl.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
 
                 Me.Controls.Clear()
