@@ -92,7 +92,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                                 objData = objResults.ToString
 
                             Else
-                                objData = DirectCast(objResults, String)
+                                objData = objResults.ToString
                             End If
                             SetValue(Me, ResultFieldName, objData)
                         Else
