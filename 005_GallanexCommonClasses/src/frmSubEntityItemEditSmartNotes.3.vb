@@ -60,7 +60,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
             Return _RememberLastPosition
         End Get
         Set(ByVal value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 
