@@ -189,7 +189,6 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 e.Cancel = True
             ElseIf DialogResult = DialogResult.Cancel Then
                 e.Cancel = False
-                RaiseEvent FormClose(Me, New System.EventArgs)
             ElseIf DialogResult = DialogResult.Ignore Then
                 ' Ignore closes without saving and leaves e.Cancel as it arrived.
                 RaiseEvent FormClose(Me, New System.EventArgs)
@@ -222,6 +221,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 Dim cEventArgs As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource)
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, cEventArgs)
+                RaiseEvent FormClose(Me, New System.EventArgs)
 
             Else
                 e.Cancel = True
@@ -377,8 +377,10 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
 
         Catch ex As MutableEntityMetaDataArgumentException
-            ' This is a late-bound call, so the control must expose a ReadOnly property.
-            CObj(cControl).ReadOnly = False
+            ' Controls without a ReadOnly property are left as they are.
+            If TypeDescriptor.GetProperties(cControl)("ReadOnly") IsNot Nothing Then
+                TypeDescriptor.GetProperties(cControl)("ReadOnly").SetValue(cControl, False)
+            End If
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try
@@ -413,7 +415,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
     Public Function SaveChanges(ByVal lUpdate As Boolean) As Boolean
 
         'Prompt to save the changes
-        SaveChanges()
+        Return SaveChanges()
 
     End Function
 

@@ -165,7 +165,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
     Catch ex As MutableEntityMetaDataArgumentException
 
-      CObj(cControl).ReadOnly = False
+      If TypeDescriptor.GetProperties(cControl)("ReadOnly") IsNot Nothing Then TypeDescriptor.GetProperties(cControl)("ReadOnly").SetValue(cControl, False)
 
     Catch ex As Exception
 
@@ -214,7 +214,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
     'lUpdate is here for compatibility for other developers
     'Gallanex notes editing deals with the auto publishing.
-    SaveChanges()
+    Return SaveChanges()
 
   End Function
 

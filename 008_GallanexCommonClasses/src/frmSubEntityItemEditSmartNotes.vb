@@ -900,8 +900,8 @@ Partial Public Class frmSubEntityItemEditSmartNotes
             End If
 
         Catch exMutableConditionNotFound As Act.Framework.MutableEntities.MutableEntityMetaDataArgumentException
-            ' Resolved at run time, so the control must have a ReadOnly property.
-            CObj(cControl).ReadOnly = False
+            ' Controls without a ReadOnly property are left as they are.
+            If Not System.ComponentModel.TypeDescriptor.GetProperties(cControl)("ReadOnly") Is Nothing Then System.ComponentModel.TypeDescriptor.GetProperties(cControl)("ReadOnly").SetValue(cControl, False)
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try
@@ -944,7 +944,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
     Public Function SaveChanges(ByVal lUpdate As Boolean) As Boolean
 
-        SaveChanges()
+        Return SaveChanges()
 
     End Function
     ''' <summary>
