@@ -57,8 +57,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                     ' The source folder is named by the runtime version of the assembly that
                     ' defines the exception type, e.g. "v4.0.30319" and a FileName of "Foo"
                     ' give ...\Framework\v4.0.30319\Foo.dll.
-                    Dim FilePath As String = "C:\Windows\Microsoft.NET\Framework\" & exp.GetType.Assembly.ImageRuntimeVersion & "\" & exp.FileName & ".dll"
-                    Dim FilePathNew As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & exp.FileName & ".dll"
+                    Dim AssemblyFileName As String = New System.Reflection.AssemblyName(exp.FileName).Name
+                    Dim FilePath As String = "C:\Windows\Microsoft.NET\Framework\" & exp.GetType.Assembly.ImageRuntimeVersion & "\" & AssemblyFileName & ".dll"
+                    Dim FilePathNew As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & AssemblyFileName & ".dll"
 
                     If System.IO.File.Exists(FilePath) Then
                         ' The copy is offered only when the framework file exists and the
@@ -82,7 +83,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 End If
 
             Catch ex As Exception
-
+                LogError.Write(ex, "ToolKitDesigner")
             End Try
 
             ' Reached whether the designer closed normally or failed with a caught exception.
@@ -257,13 +258,13 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
             ' No is the default button, so pressing Enter does not delete.
             If MessageBox.Show("Are you sure you want to delete?", "Smart Notes", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
-                ' Current is read again after Remove, so the event and its args carry
-                ' whichever record the binding source moved to, or Nothing when the list
-                ' became empty.
-                EntityBindingSource.Remove(EntityBindingSource.Current)
+                ' Current is captured before Remove, so the event and its args carry
+                ' the record that was deleted.
+                Dim deletedItem As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(deletedItem)
 
-                Dim item As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, item)
+                Dim item As New CustomEntityItemEventArgs(deletedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(deletedItem, item)
 
                 ' Ignore tells the caller the record was deleted, as distinct from OK after
                 ' saving and Cancel.

@@ -346,8 +346,8 @@ Partial Public Class frmSubEntityItemEditSmartNotes
         If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
           ' The source is the framework folder for the running runtime version. The copy goes to
           ' the Plugins folder under the host's startup path.
-          Dim cStrSource As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-          Dim cStrDest As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+          Dim cStrSource As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+          Dim cStrDest As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
           If System.IO.File.Exists(cStrSource) Then
             ' An existing file in the plug-in folder is never overwritten. The copy also needs the
             ' user's Yes, and it takes effect only after the host restarts.
@@ -370,7 +370,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
           LogError.Write(ex, ex.Message)
         End If
       Catch ex As Exception
-
+        LogError.Write(ex, "ToolKitDesigner")
       End Try
 
       ' After the designer closes, whether or not it succeeded, the editor closes with Cancel so
@@ -510,10 +510,11 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
       ' The default button is No, so pressing Enter does not delete.
       If MessageBox.Show("Are you sure you want to delete?", "Smart Notes", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-        Me.EntityBindingSource.Remove(Me.EntityBindingSource.Current)
+        Dim DeletedItem As Object = Me.EntityBindingSource.Current
+        Me.EntityBindingSource.Remove(DeletedItem)
         ' Raise event
-        Dim EventArgs As New CustomEntityItemEventArgs(CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex), Me.ParentEntityItem, Me.EntityName, Me.EntityManager, EntityBindingSource, Nothing, Nothing)
-        RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, EventArgs)
+        Dim EventArgs As New CustomEntityItemEventArgs(CType(DeletedItem, CustomSubEntityGallanex), Me.ParentEntityItem, Me.EntityName, Me.EntityManager, EntityBindingSource, Nothing, Nothing)
+        RaiseEvent CustomSubEntityDelete(DeletedItem, EventArgs)
         ' Ignore lets the caller tell a deletion apart from OK and Cancel.
         DialogResult = Windows.Forms.DialogResult.Ignore
         Me.Close()

@@ -1086,8 +1086,8 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 ' that assembly into the Plugins folder. It never overwrites an existing file, and
                 ' a restart is needed afterwards.
                 If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim sCopyFrom As String = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + ex.FileName + ".dll"
-                    Dim sCopyTo As String = Application.StartupPath + "\Plugins\" + ex.FileName + ".dll"
+                    Dim sCopyFrom As String = "C:\Windows\Microsoft.NET\Framework\" + ex.GetType.Assembly.ImageRuntimeVersion + "\" + New System.Reflection.AssemblyName(ex.FileName).Name + ".dll"
+                    Dim sCopyTo As String = Application.StartupPath + "\Plugins\" + New System.Reflection.AssemblyName(ex.FileName).Name + ".dll"
                     If System.IO.File.Exists(sCopyFrom) Then
                         If Not System.IO.File.Exists(sCopyTo) Then
                             If MessageBox.Show("ERROR: Could not load file or assembly: " + ex.FileName + ControlChars.Cr + "Microsoft framework files access was denied." + ControlChars.Cr + ControlChars.Cr + "Do you want to correct this other plug-ins behavior?", "Smart Notes", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
@@ -1103,7 +1103,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 End If
 
             Catch ex2 As Exception
-
+                LogError.Write(ex2, "ToolKitDesigner")
             End Try
 
             Me.DialogResult() = DialogResult.Cancel
@@ -1249,11 +1249,11 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Smart Notes", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                ' After Remove, Current is the record that took its place, or Nothing when the
-                ' list is empty. That is the item passed with CustomSubEntityDelete.
-                EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim cEventArgs As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, CType(Nothing, Preferences_View))
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, cEventArgs)
+                ' The deleted record is kept before Remove and passed with CustomSubEntityDelete.
+                Dim DeletedItem As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(DeletedItem)
+                Dim cEventArgs As New CustomEntityItemEventArgs(DeletedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, CType(Nothing, Preferences_View))
+                RaiseEvent CustomSubEntityDelete(DeletedItem, cEventArgs)
                 ' Ignore makes the closing logic skip saving the removed record.
                 Me.DialogResult() = DialogResult.Ignore
                 Me.Close()
