@@ -76,8 +76,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         Dim IsValue_OK As Boolean = True
 
                         Dim i2 As Integer = 0
-                        ' The loop ends only when a pass removes the first bracketed token from
-                        ' the expression. Replace swaps every copy of that token, so a field used
+                        ' The loop ends when a pass removes the first bracketed token from the
+                        ' expression, or when that token cannot be cut out of it. Replace swaps
+                        ' every copy of that token, so a field used
                         ' twice is filled in once. Any branch that leaves the token in place
                         ' repeats forever.
                         While ResultFieldName.IndexOf("[") <> -1
@@ -87,11 +88,12 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                             Dim FormulFieldName As String = String.Empty
                             Try
                                 ' For a token "[TABLE.FIELD]", this gives "FIELD", the text after
-                                ' the first dot. Parse errors are shown to the user, and the loop
-                                ' goes on.
+                                ' the first dot. Parse errors are shown to the user. When the token
+                                ' cannot be cut out, the loop ends.
                                 FormulFieldName = ResultFieldName.Substring(ResultFieldName.IndexOf("[") + 1, ResultFieldName.IndexOf("]") - ResultFieldName.IndexOf("[") - 1)
                             Catch ex As Exception
                                 MessageBox.Show("An error occurred calculating this math function_001: " & ex.Message & vbCr & vbCr & ResultFieldName, "Smart Notes", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit While
                             End Try
 
                             Try
@@ -165,7 +167,13 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                                 Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
 
+                                    IsValue_OK = False
+                                    ResultFieldName = ResultFieldName.Replace("[" & FullFieldName & "]", FieldName)
+
                                 Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+
+                                    IsValue_OK = False
+                                    ResultFieldName = ResultFieldName.Replace("[" & FullFieldName & "]", FieldName)
 
                                 Case Else
 
@@ -209,13 +217,18 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                         End If
                                     Else
                                         If Me.ParentEntityManager IsNot Nothing Then
-                                            If TableName.Substring(5).ToUpper = Me.ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
+                                            If TableName.Length >= 5 AndAlso TableName.Substring(5).ToUpper = Me.ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
                                                 fd2 = CustomSubEntity.GetFieldDescriptorByAlias(FormulFieldName, Me.ParentEntityManager)
+                                                If fd2 IsNot Nothing AndAlso fd2.GetValue(Me.ParentEntityItem) IsNot Nothing Then
+                                                    FieldName = CType(fd2.GetValue(Me.ParentEntityItem), String)
+                                                End If
                                             End If
                                         End If
-                                        ' FieldName is still empty here, so the token is removed
-                                        ' from the expression rather than replaced by a number.
-                                        IsValue_OK = False
+                                        ' Unless a parent value was found, FieldName is still empty here, so the
+                                        ' token is removed from the expression rather than replaced by a number.
+                                        If FieldName = Nothing Or FieldName = String.Empty Then
+                                            IsValue_OK = False
+                                        End If
                                     End If
 
                                     ResultFieldName = ResultFieldName.Replace("[" & FullFieldName & "]", FieldName)
@@ -230,7 +243,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         Try
                             Dim result As Object = Nothing
                             result = GetMathResults(dr, ResultFieldName)
-                            ValueChanged = UpdateMathFieldResults(dr, result, IsValue_OK)
+                            ValueChanged = UpdateMathFieldResults(dr, result, IsValue_OK) Or ValueChanged
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & vbCr & vbCr & "Formula   :    " & dr("Formula").ToString & vbCr & vbCr & "Expression:    " & ResultFieldName, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End Try
@@ -386,14 +399,20 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                                         Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
 
+                                            IsValue_OK = False
+                                            ResultFieldName = ResultFieldName.Replace("[" & DotFullFieldName & "]", FieldName)
+
                                         Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+
+                                            IsValue_OK = False
+                                            ResultFieldName = ResultFieldName.Replace("[" & DotFullFieldName & "]", FieldName)
 
                                         Case Else
 
                                             Dim IsParent As Boolean = False
 
                                             Dim fd2 As MutableEntities.MutableEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FullFieldName, Me.EntityManager)
-                                            If fd2 Is Nothing Then
+                                            If fd2 Is Nothing AndAlso TableName.Length >= 5 Then
                                                 fd2 = CustomSubEntity.GetFieldDescriptorByAlias(Me.HostFramework, FullFieldName, TableName.Substring(5))
                                                 IsParent = True
                                             End If
@@ -456,7 +475,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                 Try
                                     Dim result As Object = Nothing
                                     result = GetMathResults(dr, ResultFieldName)
-                                    ValueChanged = UpdateMathFieldResults(dr, result, IsValue_OK)
+                                    ValueChanged = UpdateMathFieldResults(dr, result, IsValue_OK) Or ValueChanged
                                 Catch ex As Exception
                                     MessageBox.Show("Error in formula." & vbCr & vbCr & "Formula   :    " & dr("Formula").ToString & vbCr & vbCr & "Expression:    " & ResultFieldName, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End Try

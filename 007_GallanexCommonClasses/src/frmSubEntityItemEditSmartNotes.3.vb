@@ -276,8 +276,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         Dim bProceed As Boolean = True
                         Dim iCount As Integer = 0
 
-                        ' The loop ends only when no "[" remains. Each pass has to replace the
-                        ' first bracketed token, or the loop never finishes.
+                        ' The loop ends when no "[" remains, or when the first bracketed token
+                        ' cannot be cut out. Each pass has to replace that token, or the loop
+                        ' never finishes.
                         While Not strReturn.IndexOf("[") = -1
 
                             Dim sCalculatedValue As String = String.Empty
@@ -289,6 +290,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                             Catch ex As Exception
                                 MessageBox.Show("An error occurred calculating this math function_001: " & ex.Message & vbCr & vbCr & strReturn, "Smart Notes", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit While
                             End Try
 
                             'Remove the table name
@@ -435,17 +437,19 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                     Else
                                         If Not Me.ParentEntityManager Is Nothing Then
 
-                                            If sTableName.Substring(5).ToUpper = ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
+                                            If sTableName.Length >= 5 AndAlso sTableName.Substring(5).ToUpper = ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
                                                 ExpressionFieldDesc = CustomSubEntity.GetFieldDescriptorByAlias(sFieldNameExpr, ParentEntityManager)
+                                                If Not ExpressionFieldDesc Is Nothing AndAlso Not ExpressionFieldDesc.GetValue(ParentEntityItem) Is Nothing Then sCalculatedValue = CStr(ExpressionFieldDesc.GetValue(ParentEntityItem))
                                             End If
 
                                         End If
 
-                                        bProceed = False
+                                        If sCalculatedValue = Nothing Or sCalculatedValue = String.Empty Then bProceed = False
                                     End If
 
                                     ' This runs even when no descriptor was found. In that case
-                                    ' the token is replaced with an empty string.
+                                    ' the token is replaced with an empty string, unless the parent
+                                    ' entity supplied a value.
                                     strReturn = strReturn.Replace("[" & sFieldValue & "]", sCalculatedValue)
 
                             End Select
@@ -458,7 +462,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                             ' both the configured formula and the expanded text, then moves on to
                             ' the next formula.
                             objresult = GetMathResults(dRow1, strReturn)
-                            bUpdated = UpdateMathFieldResults(dRow1, objresult, bProceed)
+                            bUpdated = UpdateMathFieldResults(dRow1, objresult, bProceed) Or bUpdated
 
                         Catch ex As Exception
 

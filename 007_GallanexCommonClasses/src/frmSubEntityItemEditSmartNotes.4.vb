@@ -205,8 +205,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                         formula = formula.Replace("[" & orginalFormulaText & "]", FieldValue)
 
 
-                                    Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
-                                    Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+                                    Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY), ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+                                        doUpdate = False
+                                        formula = formula.Replace("[" & orginalFormulaText & "]", FieldValue)
                                     Case Else
 
 
@@ -219,7 +220,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                         ' from the parent record.
                                         customFieldDescriptor2 = CustomSubEntity.GetFieldDescriptorByAlias(fieldName, EntityManager)
 
-                                        If customFieldDescriptor2 Is Nothing Then
+                                        If customFieldDescriptor2 Is Nothing AndAlso tableName.Length >= 5 Then
                                             ' Drops the first five characters of the table name,
                                             ' so the name must be at least five characters long.
                                             customFieldDescriptor2 = CustomSubEntity.GetFieldDescriptorByAlias(HostFramework, fieldName, tableName.Substring(5))
@@ -299,7 +300,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                 Dim objA As Object = Nothing
                                 objA = GetMathResults(dr, formula)
                                 ' doUpdate is false when any reference could not be resolved.
-                                resultData = UpdateMathFieldResults(dr, objA, doUpdate)
+                                resultData = UpdateMathFieldResults(dr, objA, doUpdate) Or resultData
                             Catch ex As Exception
 
                                 ' Shows both the stored formula and the expression after

@@ -1535,7 +1535,8 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         Dim C As Integer = 0
 
                         ' Each pass must remove the first bracketed token from txtExpression,
-                        ' because the loop ends only when no "[" is left. Replace removes every
+                        ' because the loop ends when no "[" is left, or when that token cannot
+                        ' be cut out. Replace removes every
                         ' occurrence of the same token at once, so a field used twice in one
                         ' formula is looked up only once.
                         Do Until txtExpression.IndexOf("[") = -1
@@ -1547,6 +1548,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                 Field = txtExpression.Substring(txtExpression.IndexOf("[") + 1, txtExpression.IndexOf("]") - txtExpression.IndexOf("[") - 1)
                             Catch ex As Exception
                                 MessageBox.Show("An error occurred calculating this math function_001:" + " " + ex.Message + ControlChars.Cr + ControlChars.Cr + txtExpression, "Smart Notes", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Do
                             End Try
 
                             Try
@@ -1662,14 +1664,15 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                         End If
                                     Else
 
-                                        ' An unresolved token is removed from the expression, and
-                                        ' the result field is cleared.
+                                        ' A token not found on the parent entity either is removed
+                                        ' from the expression, and the result field is cleared.
                                         If Not ParentEntityManager Is Nothing Then
-                                            If strTableName.Substring(5).ToUpper = ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
+                                            If strTableName.Length >= 5 AndAlso strTableName.Substring(5).ToUpper = ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then
                                                 FieldDescriptorL = CustomSubEntity.GetFieldDescriptorByAlias(Field, ParentEntityManager)
+                                                If Not FieldDescriptorL Is Nothing AndAlso Not FieldDescriptorL.GetValue(ParentEntityItem) Is Nothing Then Results = CStr(FieldDescriptorL.GetValue(ParentEntityItem))
                                             End If
                                         End If
-                                        Missing_Field = False
+                                        If Results = Nothing Or Results = String.Empty Then Missing_Field = False
                                     End If
                                     txtExpression = txtExpression.Replace("[" + VariableFullName + "]", Results)
 
@@ -1680,7 +1683,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                             objResults = Nothing
                             objResults = GetMathResults(cRow, txtExpression)
-                            lNeedRefresh = UpdateMathFieldResults(cRow, objResults, Missing_Field)
+                            lNeedRefresh = UpdateMathFieldResults(cRow, objResults, Missing_Field) Or lNeedRefresh
 
                         Catch ex As Exception
 
@@ -1862,7 +1865,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                                             Dim Local As Boolean = False
                                             Dim FieldDescriptorL As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(Field, EntityManager)
-                                            If FieldDescriptorL Is Nothing Then
+                                            If FieldDescriptorL Is Nothing AndAlso tTable.Length >= 5 Then
 
                                                 FieldDescriptorL = CustomSubEntity.GetFieldDescriptorByAlias(HostFramework, Field, tTable.Substring(5))
                                                 Local = True
@@ -1931,7 +1934,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                 Try
                                     objResults = Nothing
                                     objResults = GetMathResults(cRow, txtExpression)
-                                    lNeedRefresh = UpdateMathFieldResults(cRow, objResults, Missing_Field)
+                                    lNeedRefresh = UpdateMathFieldResults(cRow, objResults, Missing_Field) Or lNeedRefresh
 
                                 Catch ex As Exception
 
