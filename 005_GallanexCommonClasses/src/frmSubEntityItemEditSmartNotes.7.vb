@@ -35,10 +35,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
             ' returns False.
             If fd Is Nothing Then Exit Function
             Select Case fd.ACTFieldType
-                ' UtcDateTime is also listed in the date case below. Select Case runs only the
-                ' first matching Case, so UtcDateTime fields are written here as strings.
+                ' UtcDateTime fields are handled by the date case below.
                 Case Database.FieldDataType.AnsiString, Database.FieldDataType.Lookup, Database.FieldDataType.List,
-                      Database.FieldDataType.String, Database.FieldDataType.Structure, Database.FieldDataType.Metadata, Database.FieldDataType.UtcDateTime, Database.FieldDataType.MultiList
+                      Database.FieldDataType.String, Database.FieldDataType.Structure, Database.FieldDataType.Metadata, Database.FieldDataType.MultiList
                     'String & Lookup Type
                     Try
                         'update the result value;
@@ -218,10 +217,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         If isTxtExpressionGood = True And objResults <> Nothing Then
                             Dim _NewValue As Boolean = False
                             If objResults.GetType.ToString = "System.String" Then
-                                ' Convert.ToBoolean on a string accepts only "True" or
-                                ' "False", in any case. A numeric result such as "1" throws
-                                ' FormatException and ends in the error message.
-                                _NewValue = Convert.ToBoolean(objResults.ToString)
+                                ' "True" or "False" text is parsed directly; numeric text such
+                                ' as "1" or "0" is read as a number, where non-zero is True.
+                                _NewValue = If(Boolean.TryParse(objResults.ToString, _NewValue), _NewValue, Convert.ToBoolean(Convert.ToDecimal(objResults.ToString)))
                             ElseIf objResults.GetType.ToString = "System.Boolean" Then
                                 _NewValue = CType(objResults, Boolean)
                             Else
@@ -265,6 +263,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
             ' Errors outside the per-type blocks, such as the bracket parsing above, are
             ' logged without a message box.
             LogError.Write(ex, "UpdateMathFieldResults")
+            Return False
         End Try
 
         ' Reached when the value was written or left unchanged, and for any field type with no

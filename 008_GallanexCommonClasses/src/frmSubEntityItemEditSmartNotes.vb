@@ -2126,9 +2126,9 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         If isTxtExpressionGood = True And objResults <> Nothing Then
                             Dim varVaue As Boolean = False
                             If objResults.GetType().ToString = "System.String" Then
-                                ' Convert.ToBoolean accepts only "True" or "False" in any case. A
-                                ' numeric result such as "1" fails with the message below.
-                                varVaue = Convert.ToBoolean(objResults.ToString)
+                                ' "True" or "False" text is parsed directly; numeric text such
+                                ' as "1" or "0" is read as a number, where non-zero is True.
+                                varVaue = If(Boolean.TryParse(objResults.ToString, varVaue), varVaue, Convert.ToBoolean(Convert.ToDecimal(objResults.ToString)))
                             ElseIf objResults.GetType().ToString = "System.Boolean" Then
                                 varVaue = DirectCast(objResults, Boolean)
                             Else
@@ -2159,7 +2159,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
         Catch ex As System.Exception
 
             LogError.Write(ex, "UpdateMathFieldResults")
-
+            Return False
         End Try
         Return True
 
