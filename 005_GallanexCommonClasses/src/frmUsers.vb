@@ -29,8 +29,8 @@ Partial Public Class frmUsers
     End Sub
 
     Private Sub lstUsers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstUsers.SelectedIndexChanged
-        ' OK starts disabled in the designer; the first selection change enables it.
-        uiBtnOK.Enabled = True
+        ' OK starts disabled in the designer; it stays enabled only while a user is selected.
+        uiBtnOK.Enabled = lstUsers.SelectedIndices.Count > 0
     End Sub
 
     ''' <summary>

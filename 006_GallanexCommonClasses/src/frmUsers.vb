@@ -29,8 +29,8 @@ Public Class frmUsers
 
     Private Sub lstUsers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstUsers.SelectedIndexChanged
 
-        ' The OK button starts disabled in the designer, so the first selection change enables it.
-        Me.uiBtnOK.Enabled = True
+        ' The OK button starts disabled in the designer and is enabled only while a user is selected.
+        Me.uiBtnOK.Enabled = Me.lstUsers.SelectedIndices.Count > 0
 
     End Sub
 

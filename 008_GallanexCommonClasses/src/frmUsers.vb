@@ -24,8 +24,8 @@ Public Class frmUsers
     End Sub
 
     Private Sub lstUsers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstUsers.SelectedIndexChanged
-        ' OK starts disabled in the designer and is enabled by the first selection change.
-        uiBtnOK.Enabled = True
+        ' OK starts disabled in the designer and is enabled only while a user is selected.
+        uiBtnOK.Enabled = lstUsers.SelectedIndices.Count > 0
     End Sub
 
     ''' <summary>
