@@ -22,11 +22,12 @@ Partial Class usrAttachedToCustomTable
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(usrAttachedToCustomTable))
         Me.GridEX_CustomTables = New Janus.Windows.GridEX.GridEX()
-        Me.ImageList1 = New System.Windows.Forms.ImageList()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.UiContextMenu1Attach = New Janus.Windows.UI.CommandBars.UIContextMenu()
-        Me.UiCommandManagerAttach = New Janus.Windows.UI.CommandBars.UICommandManager()
+        Me.UiCommandManagerAttach = New Janus.Windows.UI.CommandBars.UICommandManager(Me.components)
         Me.BottomRebar1 = New Janus.Windows.UI.CommandBars.UIRebar()
         Me.UiCommandBarAttach = New Janus.Windows.UI.CommandBars.UICommandBar()
         Me.mnuEntityNew2 = New Janus.Windows.UI.CommandBars.UICommand("mnuEntityNew")
@@ -40,7 +41,7 @@ Partial Class usrAttachedToCustomTable
         Me.mnuMathSums1 = New Janus.Windows.UI.CommandBars.UICommand("mnuMathSums")
         Me.mnuEditColumn2 = New Janus.Windows.UI.CommandBars.UICommand("mnuEditColumn")
         Me.mnuPrint2 = New Janus.Windows.UI.CommandBars.UICommand("mnuPrint")
-        Me.ImageList2 = New System.Windows.Forms.ImageList()
+        Me.ImageList2 = New System.Windows.Forms.ImageList(Me.components)
         Me.mnuCustomizeColumns = New Janus.Windows.UI.CommandBars.UICommand("mnuCustomizeColumns")
         Me.mnuCustomizeColumns_save1 = New Janus.Windows.UI.CommandBars.UICommand("mnuCustomizeColumns_save")
         Me.Separator12 = New Janus.Windows.UI.CommandBars.UICommand("Separator")
