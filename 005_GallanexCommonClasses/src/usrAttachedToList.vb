@@ -14,6 +14,7 @@ Public Class usrAttachedToList
 
         ' Add any initialization after the InitializeComponent() call.
         GridExSetDefaultStyle(GridEX_Contacts)
+        GridExSetDefaultStyle(GridEX_Companies)
         GridExSetDefaultStyle(GridEX_Groups)
         GridExSetDefaultStyle(GridEX_opps)
         GridExSetDefaultStyle(GridEX_Users)
