@@ -1,6 +1,7 @@
 Imports Gallanex.Common.Classes.Objects
 Imports System.ComponentModel
 Imports System.Threading
+Imports System.Text.RegularExpressions
 Imports Gallanex.Common.Classes.CustomControls
 
 Public Class usrDateTimePickerRange
@@ -293,9 +294,9 @@ Public Class usrDateTimePickerRange
                 Me.Size = New Point(365, 90)
                 lblStartDate.Visible = True
                 lblEndDate.Visible = True
-                lblDuration.Visible = Not ShowDuration
-                cboDuration.Visible = Not ShowDuration
-                chkUseBanner.Visible = Not ShowUseBanner
+                lblDuration.Visible = ShowDuration
+                cboDuration.Visible = ShowDuration
+                chkUseBanner.Visible = ShowUseBanner
                 lblEndDate.Visible = ShowEndDate
                 dtPickerEndTime.Visible = ShowEndDate
                 lblEndTime.Visible = ShowEndDate
@@ -324,19 +325,11 @@ Public Class usrDateTimePickerRange
                     EndDateTime = StartDateTime
                 Else
                     Dim Mintues As Integer = 0
-                    ' A unit is read from the letters: H multiplies by 60 and D by 1440, otherwise
-                    ' the number is minutes. E.g. "2 hours" is 120 and "3 days" is 4320. Negative
-                    ' results are clamped to zero.
-                    If CType(sender, ComboBox).Text.ToUpper.Contains("H") Then
-                        Mintues = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text) * 60)
-                        If Mintues < 0 Then Mintues = 0
-                    ElseIf CType(sender, ComboBox).Text.ToUpper.Contains("D") Then
-                        Mintues = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text) * 60 * 24)
-                        If Mintues < 0 Then Mintues = 0
-                    Else
-                        Mintues = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text))
-                        If Mintues < 0 Then Mintues = 0
-                    End If
+                    ' A unit is read from the letter after each number: H multiplies by 60 and D by
+                    ' 1440, otherwise the number is minutes, and the parts are added. E.g. "2 hours"
+                    ' is 120 and "3 days" is 4320. Negative results are clamped to zero.
+                    Mintues = getTypedMinutes(CType(sender, ComboBox).Text)
+                    If Mintues < 0 Then Mintues = 0
                     EndDateTime = StartDateTime.AddMinutes(Mintues)
                 End If
             End If
@@ -503,7 +496,7 @@ Public Class usrDateTimePickerRange
 
                 ' With no marker typed, AM or PM is taken from the current clock.
                 If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then
-                    If Now.TimeOfDay.Hours > 12 Then
+                    If Now.TimeOfDay.Hours >= 12 Then
                         cboTime.Text &= " PM"
                     Else
                         cboTime.Text &= " AM"
@@ -514,6 +507,8 @@ Public Class usrDateTimePickerRange
                 If cboTime.Text.ToUpper.IndexOf(":") = -1 Then
                     If Len(cboTime.Text) = 4 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":00" & cboTime.Text.Substring(1)
+                    ElseIf Len(cboTime.Text) = 5 AndAlso cboTime.Text.Substring(2, 1) = " " Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) & ":00" & cboTime.Text.Substring(2)
                     ElseIf Len(cboTime.Text) = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                     ElseIf Len(cboTime.Text) = 6 Then
@@ -529,6 +524,10 @@ Public Class usrDateTimePickerRange
                         cboTime.Text = "0" & cboTime.Text & ":00"
                     ElseIf Len(cboTime.Text) = 2 Then
                         cboTime.Text = cboTime.Text & ":00"
+                    ElseIf Len(cboTime.Text) = 3 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
+                    ElseIf Len(cboTime.Text) = 4 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) & ":" & cboTime.Text.Substring(2)
                     ElseIf Len(cboTime.Text) = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                     ElseIf Len(cboTime.Text) = 6 Then
@@ -544,12 +543,19 @@ Public Class usrDateTimePickerRange
                 ' same whether the culture puts the day or the month first.
                 StartDateTime = StartDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
             Else
-                EndDateTime = StartDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
+                EndDateTime = EndDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
             End If
         Catch ex As Exception
-            ' When the text can't be parsed, the error is logged and the property keeps its old
-            ' value.
+            ' When the text can't be parsed, the error is logged, the property keeps its old
+            ' value and the combo is set back to that value.
             Utilities.LogError.Write(ex, "ValidateTime")
+            RemoveHandles()
+            If StartTime Then
+                cboTime.Text = StartDateTime.ToString(Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern)
+            Else
+                cboTime.Text = EndDateTime.ToString(Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern)
+            End If
+            AddHandles()
         End Try
     End Sub
 
@@ -611,5 +617,24 @@ Public Class usrDateTimePickerRange
             Utilities.LogError.Write(ex, "getMinuteItem")
         End Try
         Return Nothing
+    End Function
+
+    Private Function getTypedMinutes(ByVal text As String) As Integer
+        Dim defaultFactor As Integer = 1
+        If text.ToUpper.Contains("H") Then
+            defaultFactor = 60
+        ElseIf text.ToUpper.Contains("D") Then
+            defaultFactor = 1440
+        End If
+        Dim total As Double = 0
+        For Each m As Match In Regex.Matches(text.ToUpper, "(-?\d+(?:\.\d+)?)\s*([A-Z]?)")
+            Select Case m.Groups(2).Value
+                Case "D" : total += Val(m.Groups(1).Value) * 1440
+                Case "H" : total += Val(m.Groups(1).Value) * 60
+                Case "M" : total += Val(m.Groups(1).Value)
+                Case Else : total += Val(m.Groups(1).Value) * defaultFactor
+            End Select
+        Next
+        Return Convert.ToInt32(total)
     End Function
 End Class

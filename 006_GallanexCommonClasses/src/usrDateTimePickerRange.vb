@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Drawing.Design
+Imports System.Text.RegularExpressions
 Imports Gallanex.Common.Classes.CustomControls
 Imports Gallanex.Common.Utilities
 Imports Act.Framework.Activities
@@ -374,30 +375,18 @@ Public Class usrDateTimePickerRange
             ' Typed text is parsed only when no preset item is selected. These Validating handlers
             ' take EventArgs, so they never cancel the focus change.
             If DirectCast(sender, Janus.Windows.EditControls.UIComboBox).SelectedItem Is Nothing Then
-                Dim strDuration As String = cboDuration.SelectedValue
+                Dim strDuration As String = cboDuration.Text
                 ' An empty numeric part means zero duration, so the end is set equal to the start.
                 If (Strings.StripNonNumeric(strDuration)) = String.Empty Then
                     EndDateTime = StartDateTime
                 Else
-                    Dim iDuration As Integer = 0
-                    ' The unit is taken from a letter: H multiplies by 60 and D by 1440. Otherwise
-                    ' the number is minutes. Example: a number 2 with H gives 120, and with D
-                    ' gives 2880. Negatives are clamped to 0.
-                    If strDuration.ToUpper.Contains("H") Then
-                        iDuration = Convert.ToInt32(CDbl(Strings.StripNonNumeric(strDuration)) * 60)
-                        If iDuration < 0 Then
-                            iDuration = 0
-                        End If
-                    ElseIf strDuration.ToUpper.Contains("D") Then
-                        iDuration = Convert.ToInt32(CDbl(Strings.StripNonNumeric(strDuration)) * 60 * 24)
-                        If iDuration < 0 Then
-                            iDuration = 0
-                        End If
-                    Else
-                        iDuration = Convert.ToInt32(Strings.StripNonNumeric(strDuration))
-                        If iDuration < 0 Then
-                            iDuration = 0
-                        End If
+                    ' The unit is taken from the letter after each number: H multiplies by 60 and
+                    ' D by 1440, otherwise the number is minutes, and the parts are added. Example:
+                    ' "1 hours 30 minutes" gives 90, and "2 days" gives 2880. Negatives are
+                    ' clamped to 0.
+                    Dim iDuration As Integer = getTypedMinutes(strDuration)
+                    If iDuration < 0 Then
+                        iDuration = 0
                     End If
                     EndDateTime = StartDateTime.AddMinutes(iDuration)
                 End If
@@ -570,14 +559,16 @@ Public Class usrDateTimePickerRange
                 If cboTime.Text.Length = 1 Then cboTime.Text = cboTime.Text + ":00"
                 If cboTime.Text.ToUpper.IndexOf("AM") = -1 And cboTime.Text.ToUpper.IndexOf("A") <> -1 Then cboTime.Text = cboTime.Text.ToUpper.Replace("A", " AM")
                 If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("P") <> -1 Then cboTime.Text = cboTime.Text.ToUpper.Replace("P", " PM")
-                ' When no AM/PM is given, the current clock decides: hour 13 and later gives PM,
-                ' and anything up to 12:59 gives AM.
-                If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then If Now.TimeOfDay.Hours > 12 Then cboTime.Text = cboTime.Text + " PM" Else cboTime.Text = cboTime.Text + " AM"
+                ' When no AM/PM is given, the current clock decides: hour 12 and later gives PM,
+                ' and anything before noon gives AM.
+                If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then If Now.TimeOfDay.Hours >= 12 Then cboTime.Text = cboTime.Text + " PM" Else cboTime.Text = cboTime.Text + " AM"
                 ' Digits without a colon get one inserted by length. Examples: "9p" becomes "9 PM"
                 ' and then "9:00 PM"; "930p" becomes "9:30 PM"; "1030p" becomes "10:30 PM".
                 If cboTime.Text.ToUpper.IndexOf(":") = -1 Then
                     If cboTime.Text.Length = 4 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":00" + cboTime.Text.Substring(1)
+                    ElseIf cboTime.Text.Length = 5 AndAlso cboTime.Text.Substring(2, 1) = " " Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) + ":00" + cboTime.Text.Substring(2)
                     ElseIf cboTime.Text.Length = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
                     ElseIf cboTime.Text.Length = 6 Then
@@ -593,6 +584,10 @@ Public Class usrDateTimePickerRange
                         cboTime.Text = "0" + cboTime.Text + ":00"
                     ElseIf cboTime.Text.Length = 2 Then
                         cboTime.Text = cboTime.Text + ":00"
+                    ElseIf cboTime.Text.Length = 3 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
+                    ElseIf cboTime.Text.Length = 4 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) + ":" + cboTime.Text.Substring(2)
                     ElseIf cboTime.Text.Length = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
                     ElseIf cboTime.Text.Length = 6 Then
@@ -605,11 +600,14 @@ Public Class usrDateTimePickerRange
             ' The typed time is parsed against a fixed date, and midnight of that date is
             ' subtracted, leaving minutes since midnight. Only the time of day changes; the stored
             ' date part is kept. The fixed date reads the same in month-first and day-first
-            ' cultures. If the text still doesn't parse, the error is logged and the time stays as
-            ' it was.
+            ' cultures. If the text still doesn't parse, the error is logged, the time stays as it
+            ' was and the combo is set back to it.
             If StartTime Then StartDateTime = StartDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " + cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes) Else EndDateTime = EndDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " + cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
         Catch ex As Exception
             LogError.Write(ex, "ValidateTime")
+            RemoveHandles()
+            If StartTime Then cboTime.Text = StartDateTime.ToString(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern) Else cboTime.Text = EndDateTime.ToString(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern)
+            AddHandles()
         End Try
     End Sub
 
@@ -703,4 +701,23 @@ Public Class usrDateTimePickerRange
 
     Private Sub usrDateTimePickerRange_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
+
+    Private Function getTypedMinutes(ByVal text As String) As Integer
+        Dim defaultFactor As Integer = 1
+        If text.ToUpper.Contains("H") Then
+            defaultFactor = 60
+        ElseIf text.ToUpper.Contains("D") Then
+            defaultFactor = 1440
+        End If
+        Dim total As Double = 0
+        For Each m As Match In Regex.Matches(text.ToUpper, "(-?\d+(?:\.\d+)?)\s*([A-Z]?)")
+            Select Case m.Groups(2).Value
+                Case "D" : total += Val(m.Groups(1).Value) * 1440
+                Case "H" : total += Val(m.Groups(1).Value) * 60
+                Case "M" : total += Val(m.Groups(1).Value)
+                Case Else : total += Val(m.Groups(1).Value) * defaultFactor
+            End Select
+        Next
+        Return Convert.ToInt32(total)
+    End Function
 End Class

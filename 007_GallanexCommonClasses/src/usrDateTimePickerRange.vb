@@ -1,6 +1,7 @@
 Imports System.Threading
 Imports System.Windows.Forms
 Imports System.Drawing
+Imports System.Text.RegularExpressions
 Imports Gallanex.Common.Utilities
 
 Public Class usrDateTimePickerRange
@@ -226,9 +227,9 @@ Public Class usrDateTimePickerRange
                 Me.Size = New System.Drawing.Point(365, 90)
                 Me.lblStartDate.Visible = True
                 Me.lblEndDate.Visible = True
-                Me.lblDuration.Visible = Not ShowDuration
-                Me.cboDuration.Visible = Not ShowDuration
-                Me.chkUseBanner.Visible = Not ShowUseBanner
+                Me.lblDuration.Visible = ShowDuration
+                Me.cboDuration.Visible = ShowDuration
+                Me.chkUseBanner.Visible = ShowUseBanner
                 Me.lblEndDate.Visible = ShowEndDate
                 Me.dtPickerEndTime.Visible = ShowEndDate
                 Me.lblEndTime.Visible = ShowEndDate
@@ -262,28 +263,12 @@ Public Class usrDateTimePickerRange
                     ' With no digits at all, the duration collapses to zero.
                     EndDateTime = StartDateTime
                 Else
-                    Dim minutes As Integer = 0
-                    ' "H" is tested before "D", so text containing both letters counts as hours.
-                    ' Text with neither letter, such as "45 minutes", is taken as minutes. For
-                    ' example, digits "2" with an H give 120 minutes.
-                    If CType(sender, ComboBox).Text.ToUpper.Contains("H") Then
-                        ' The stripped text is multiplied as a number through VB's
-                        ' string-to-number conversion. Negative results are clamped to 0, so this
-                        ' path never places the end before the start.
-                        minutes = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text) * 60)
-                        If minutes < 0 Then
-                            minutes = 0
-                        End If
-                    ElseIf CType(sender, ComboBox).Text.ToUpper.Contains("D") Then
-                        minutes = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text) * 60 * 24)
-                        If minutes < 0 Then
-                            minutes = 0
-                        End If
-                    Else
-                        minutes = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text))
-                        If minutes < 0 Then
-                            minutes = 0
-                        End If
+                    ' Each number takes the unit letter after it: H is hours, D is days, otherwise
+                    ' minutes, and the parts are added, so "1 hours 30 minutes" gives 90. Negative
+                    ' results are clamped to 0, so this path never places the end before the start.
+                    Dim minutes As Integer = getTypedMinutes(CType(sender, ComboBox).Text)
+                    If minutes < 0 Then
+                        minutes = 0
                     End If
                     EndDateTime = StartDateTime.AddMinutes(minutes)
                 End If
@@ -457,6 +442,8 @@ Public Class usrDateTimePickerRange
                 If cboTime.Text.ToUpper.IndexOf(":") = -1 Then
                     If cboTime.Text.Length = 4 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":00" + cboTime.Text.Substring(1)
+                    ElseIf cboTime.Text.Length = 5 AndAlso cboTime.Text.Substring(2, 1) = " " Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) + ":00" + cboTime.Text.Substring(2)
                     ElseIf cboTime.Text.Length = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
                     ElseIf cboTime.Text.Length = 6 Then
@@ -472,6 +459,10 @@ Public Class usrDateTimePickerRange
                         cboTime.Text = "0" & cboTime.Text & ":00"
                     ElseIf cboTime.Text.Length = 2 Then
                         cboTime.Text = cboTime.Text & ":00"
+                    ElseIf cboTime.Text.Length = 3 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
+                    ElseIf cboTime.Text.Length = 4 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) + ":" + cboTime.Text.Substring(2)
                     ElseIf cboTime.Text.Length = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) + ":" + cboTime.Text.Substring(1)
                     ElseIf cboTime.Text.Length = 6 Then
@@ -631,4 +622,23 @@ Property ShowDuration() As Boolean
     End Property
     Dim _ACTFieldEnd As String = "ACTIVITY EndTime"
 
+
+    Private Function getTypedMinutes(ByVal text As String) As Integer
+        Dim defaultFactor As Integer = 1
+        If text.ToUpper.Contains("H") Then
+            defaultFactor = 60
+        ElseIf text.ToUpper.Contains("D") Then
+            defaultFactor = 1440
+        End If
+        Dim total As Double = 0
+        For Each m As Match In Regex.Matches(text.ToUpper, "(-?\d+(?:\.\d+)?)\s*([A-Z]?)")
+            Select Case m.Groups(2).Value
+                Case "D" : total += Val(m.Groups(1).Value) * 1440
+                Case "H" : total += Val(m.Groups(1).Value) * 60
+                Case "M" : total += Val(m.Groups(1).Value)
+                Case Else : total += Val(m.Groups(1).Value) * defaultFactor
+            End Select
+        Next
+        Return Convert.ToInt32(total)
+    End Function
 End Class

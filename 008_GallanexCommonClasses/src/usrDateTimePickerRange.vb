@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
 Imports System.ComponentModel.Design.Serialization
+Imports System.Text.RegularExpressions
 Imports Gallanex.Common.Utilities
 ''' <summary>
 ''' Input control for a start/end range. The two DateTime fields are the stored values, and the
@@ -266,20 +267,10 @@ Public Class usrDateTimePickerRange
                     EndDateTime = StartDateTime
                     Return
                 End If
-                Dim MinutesDiff As Int32 = 0
-                ' "H" is tested before "D", so text holding both, such as "1 days 2 hours", is
-                ' read as hours. A number of 2 gives 120 minutes.
-                If CType(sender, ComboBox).Text.ToUpper.Contains("H") Then
-                    MinutesDiff = CInt(CDbl(Gallanex.Common.Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text)) * 60)
-                    If MinutesDiff < 0 Then MinutesDiff = 0
-                ElseIf CType(sender, ComboBox).Text.ToUpper.Contains("D") Then
-                    ' Days: a number of 3 gives 3 * 60 * 24 = 4320 minutes.
-                    MinutesDiff = CInt(CDbl(Gallanex.Common.Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text)) * 60 * 24)
-                    If MinutesDiff < 0 Then MinutesDiff = 0
-                Else
-                    MinutesDiff = Convert.ToInt32(Utilities.Strings.StripNonNumeric(CType(sender, ComboBox).Text))
-                    If MinutesDiff < 0 Then MinutesDiff = 0
-                End If
+                ' Each number takes the unit letter after it: H is hours, D is days, otherwise
+                ' minutes, and the parts are added, so "1 days 2 hours" gives 1560 minutes.
+                Dim MinutesDiff As Int32 = getTypedMinutes(CType(sender, ComboBox).Text)
+                If MinutesDiff < 0 Then MinutesDiff = 0
                 Me.EndDateTime = Me.StartDateTime.AddMinutes(MinutesDiff)
             End If
         Catch ex As Exception
@@ -438,7 +429,7 @@ Public Class usrDateTimePickerRange
                 If (cboTime.Text.ToUpper.IndexOf("PM") = -1) And (Not cboTime.Text.ToUpper.IndexOf("P") = -1) Then cboTime.Text = cboTime.Text.ToUpper.Replace("P", " PM")
                 If (cboTime.Text.ToUpper.IndexOf("PM") = -1) And (cboTime.Text.ToUpper.IndexOf("AM") = -1) Then
                     'no am / pm so accept as 24 hour.
-                    If Now.TimeOfDay.Hours > 12 Then
+                    If Now.TimeOfDay.Hours >= 12 Then
                         cboTime.Text &= " PM"
                     Else
                         cboTime.Text &= " AM"
@@ -448,6 +439,8 @@ Public Class usrDateTimePickerRange
                     ' Length 4 is a one-digit hour plus marker, so "9 AM" becomes "9:00 AM".
                     If Len(cboTime.Text) = 4 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":00" & cboTime.Text.Substring(1)
+                    ElseIf Len(cboTime.Text) = 5 AndAlso cboTime.Text.Substring(2, 1) = " " Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) & ":00" & cboTime.Text.Substring(2)
                     ElseIf Len(cboTime.Text) = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                     ElseIf Len(cboTime.Text) = 6 Then
@@ -467,6 +460,10 @@ Public Class usrDateTimePickerRange
                     ElseIf Len(cboTime.Text) = 2 Then
                         ' "14" becomes "14:00".
                         cboTime.Text = cboTime.Text & ":00"
+                    ElseIf Len(cboTime.Text) = 3 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
+                    ElseIf Len(cboTime.Text) = 4 Then
+                        cboTime.Text = cboTime.Text.Substring(0, 2) & ":" & cboTime.Text.Substring(2)
                     ElseIf Len(cboTime.Text) = 5 Then
                         cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                     ElseIf Len(cboTime.Text) = 6 Then
@@ -484,14 +481,20 @@ Public Class usrDateTimePickerRange
                 ' whether the culture puts day or month first.
                 Me.StartDateTime = StartDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
             Else
-                ' A typed end time is always placed on the start's date. An end time earlier than
-                ' the start is then refused by the setter.
-                Me.EndDateTime = StartDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
+                ' A typed end time is placed on the end's date. An end earlier than the start is
+                ' refused by the setter.
+                Me.EndDateTime = EndDateTime.Date.AddMinutes((Convert.ToDateTime("12/12/2012 " & cboTime.Text) - Convert.ToDateTime("12/12/2012 ")).TotalMinutes)
             End If
         Catch ex As Exception
-            ' On a parse failure the stored value is unchanged, but the combo keeps the normalised
-            ' text.
+            ' On a parse failure the stored value is unchanged and the combo is set back to it.
             LogError.Write(ex, "ValidateTime")
+            RemoveHandles()
+            If StartTime Then
+                cboTime.Text = StartDateTime.ToString(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern)
+            Else
+                cboTime.Text = EndDateTime.ToString(System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern)
+            End If
+            AddHandles()
         End Try
     End Sub
 
@@ -677,4 +680,23 @@ Public Class usrDateTimePickerRange
         RemoveHandler Me.cboDuration.Validating, AddressOf cboDuration_Validating
         RemoveHandler Me.cboDuration.SelectedIndexChanged, AddressOf cboDuration_SelectedIndexChanged
     End Sub
+
+    Private Function getTypedMinutes(ByVal text As String) As Integer
+        Dim defaultFactor As Integer = 1
+        If text.ToUpper.Contains("H") Then
+            defaultFactor = 60
+        ElseIf text.ToUpper.Contains("D") Then
+            defaultFactor = 1440
+        End If
+        Dim total As Double = 0
+        For Each m As Match In Regex.Matches(text.ToUpper, "(-?\d+(?:\.\d+)?)\s*([A-Z]?)")
+            Select Case m.Groups(2).Value
+                Case "D" : total += Val(m.Groups(1).Value) * 1440
+                Case "H" : total += Val(m.Groups(1).Value) * 60
+                Case "M" : total += Val(m.Groups(1).Value)
+                Case Else : total += Val(m.Groups(1).Value) * defaultFactor
+            End Select
+        Next
+        Return Convert.ToInt32(total)
+    End Function
 End Class
