@@ -41,6 +41,7 @@ Public Class usrLabelGallanexACT
                 ' InitializeComponent.
                 Me.Label1.Parent.BackColor = Color.Transparent
                 Me.Label1.BackColor = Color.Transparent
+                Return True
             End If
         End If
     End Function
@@ -60,6 +61,7 @@ Public Class usrLabelGallanexACT
                 Me.Label1.Text = cfd.DisplayName
                 Me.Label1.Parent.BackColor = Color.Transparent
                 Me.Label1.BackColor = Color.Transparent
+                Return True
             End If
         End If
     End Function

@@ -35,6 +35,7 @@ Public Class usrLabelGallanexACT
             ' The host control is made transparent too, so the background behind it shows through.
             Me.Label1.Parent.BackColor = Color.Transparent
             Me.Label1.BackColor = Color.Transparent
+            Return True
     End Function
     Public Function SetLabel(HostFramework As Act.Framework.ActFramework _
                              , cContact As Act.Framework.Contacts.Contact) As Boolean
@@ -57,6 +58,7 @@ Public Class usrLabelGallanexACT
         Me.Label1.Text = cCFD.DisplayName
         Me.Label1.Parent.BackColor = Color.Transparent
         Me.Label1.BackColor = Color.Transparent
+        Return True
     End Function
 
 

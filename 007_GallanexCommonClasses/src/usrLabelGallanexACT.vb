@@ -84,6 +84,7 @@ Public Property ACTSecurity() As String
             ' transparent.
             Me.Label1.Parent.BackColor = Color.Transparent
             Me.Label1.BackColor = Color.Transparent
+            Return True
 
         End If
     End Function
@@ -106,6 +107,7 @@ Public Property ACTSecurity() As String
             Label1.Text = cFieldDescriptor.DisplayName
             Me.Label1.Parent.BackColor = Color.Transparent
             Me.Label1.BackColor = Color.Transparent
+            Return True
 
         End If
     End Function
