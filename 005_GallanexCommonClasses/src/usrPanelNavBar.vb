@@ -228,9 +228,9 @@ Partial Friend Class usrPanelNavBar
         Me.mnuNew.Enabled = InheritableBoolean.False
         Try
             If Not bs Is Nothing Then
-                ' With a single record there is nowhere to move, so all four nav buttons stay
-                ' off.
-                If bs.Count = 1 Then
+                ' With a single record or none there is nowhere to move, so all four nav
+                ' buttons stay off.
+                If bs.Count <= 1 Then
                     Me.mnuNavBack.Enabled = InheritableBoolean.False
                     Me.mnuNavFirst.Enabled = InheritableBoolean.False
                     Me.mnuNavNext.Enabled = InheritableBoolean.False

@@ -265,7 +265,7 @@ Property ACTShowCancelButton() As Boolean
             If Not bs Is Nothing Then
                 ' A single record leaves nothing to move to, so all four navigation buttons stay
                 ' off.
-                If bs.Count = 1 Then
+                If bs.Count <= 1 Then
                     Me.mnuNavBack.Enabled = Janus.Windows.UI.InheritableBoolean.False
                     Me.mnuNavFirst.Enabled = Janus.Windows.UI.InheritableBoolean.False
                     Me.mnuNavNext.Enabled = Janus.Windows.UI.InheritableBoolean.False

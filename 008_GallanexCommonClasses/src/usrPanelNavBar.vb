@@ -273,7 +273,7 @@ Friend Class usrPanelNavBar
 
                 ' A single row is checked first, so Position 0 with Count 1 never reaches the
                 ' first-item branch and enables nothing.
-                If bs.Count = 1 Then
+                If bs.Count <= 1 Then
                     ' Only one row exists - Disable the Navigation Buttons
                     mnuNavBack.Enabled = InheritableBoolean.False
                     mnuNavFirst.Enabled = InheritableBoolean.False
