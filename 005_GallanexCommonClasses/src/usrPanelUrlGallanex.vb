@@ -81,7 +81,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute(True)>
+    <System.ComponentModel.DefaultValueAttribute(False)>
     Public Property PanelShowHelp() As Boolean
         Get
             Return Me._PanelShowHelp
@@ -95,7 +95,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute(True)>
+    <System.ComponentModel.DefaultValueAttribute(False)>
     Public Property PanelShowVideo() As Boolean
         Get
             Return Me._PanelShowVideo
@@ -123,7 +123,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute(True)>
+    <System.ComponentModel.DefaultValueAttribute(False)>
     Public Property PanelHotTrack() As Boolean
         Get
             Return Me._PanelHotTrack
@@ -299,23 +299,24 @@ Public Class usrPanelUrlGallanex
     Private Sub llblPanelTitle_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles llblPanelTitle.LinkClicked
         ' On .NET Framework, Process.Start opens a URL through the shell, which is the default
         ' browser. All three clicks open the same page.
-        Process.Start(PanelHelpURL)
+        Process.Start(PanelHelpURL & PanelHelpPageID)
     End Sub
 
     Private Sub llPlayVideo_Click(sender As Object, e As EventArgs) Handles llPlayVideo.Click
-        Process.Start(PanelHelpURL)
+        Process.Start(PanelHelpURL & PanelHelpPageID)
     End Sub
 
     Private Sub llHelp_Click(sender As Object, e As EventArgs) Handles llHelp.Click
-        Process.Start(PanelHelpURL)
+        Process.Start(PanelHelpURL & PanelHelpPageID)
     End Sub
 
     Private Sub mybase_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         Dim g As Graphics = e.Graphics
-        Dim borderPen As New Pen(Me.BorderColor)
-        ' DrawRectangle covers width + 1 pixels, so a 750 x 230 panel is outlined at 0..749,
-        ' 0..229. Padding(1, 1, 1, 0) keeps the docked title bar off the top and side lines.
-        g.DrawRectangle(borderPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        Using borderPen As New Pen(Me.BorderColor)
+            ' DrawRectangle covers width + 1 pixels, so a 750 x 230 panel is outlined at 0..749,
+            ' 0..229. Padding(1, 1, 1, 0) keeps the docked title bar off the top and side lines.
+            g.DrawRectangle(borderPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        End Using
     End Sub
 
 End Class

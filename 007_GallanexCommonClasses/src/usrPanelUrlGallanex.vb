@@ -25,7 +25,7 @@ Public Class usrPanelUrlGallanex
     Private _PanelShowHelp As Boolean = False
     Private _PanelShowVideo As Boolean = False
 
-    <ComponentModel.DefaultValue(True), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowHelp() As Boolean
+    <ComponentModel.DefaultValue(False), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowHelp() As Boolean
         Get
             Return _PanelShowHelp
         End Get
@@ -36,7 +36,7 @@ Public Class usrPanelUrlGallanex
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(True), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowVideo() As Boolean
+    <ComponentModel.DefaultValue(False), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowVideo() As Boolean
         Get
             Return _PanelShowVideo
         End Get
@@ -232,17 +232,16 @@ Public Class usrPanelUrlGallanex
 
     Private Sub llblPanelTitle_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblPanelTitle.LinkClicked
 
-        ' The URL goes to the shell, so the system's default handler opens it. PanelHelpPageID is
-        ' not added.
-        System.Diagnostics.Process.Start(PanelHelpURL)
+        ' The URL goes to the shell, so the system's default handler opens it.
+        System.Diagnostics.Process.Start(PanelHelpURL & PanelHelpPageID)
 
     End Sub
 
     Private Sub llPlayVideo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles llPlayVideo.Click
-        System.Diagnostics.Process.Start(PanelHelpURL)
+        System.Diagnostics.Process.Start(PanelHelpURL & PanelHelpPageID)
     End Sub
 
     Private Sub llHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles llHelp.Click
-        System.Diagnostics.Process.Start(PanelHelpURL)
+        System.Diagnostics.Process.Start(PanelHelpURL & PanelHelpPageID)
     End Sub
 End Class

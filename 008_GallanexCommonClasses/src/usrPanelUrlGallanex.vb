@@ -67,7 +67,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")> _
     <System.ComponentModel.Browsable(True)> _
-    <DefaultValue(True)> _
+    <DefaultValue(False)> _
     Public Property PanelShowHelp() As Boolean
         Get
             Return Me._PanelShowHelp
@@ -81,7 +81,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")> _
     <System.ComponentModel.Browsable(True)> _
-    <DefaultValue(True)> _
+    <DefaultValue(False)> _
     Public Property PanelShowVideo() As Boolean
         Get
             Return Me._PanelShowVideo
@@ -108,7 +108,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")> _
     <System.ComponentModel.Browsable(True)> _
-    <DefaultValue(True)> _
+    <DefaultValue(False)> _
     Public Property PanelHotTrack() As Boolean
         Get
             Return Me._PanelHotTrack
@@ -313,25 +313,26 @@ Public Class usrPanelUrlGallanex
     End Sub
 
     ''' <summary>
-    ''' All three open the same PanelHelpURL through the shell's default handler.
+    ''' All three open PanelHelpURL followed by PanelHelpPageID through the shell's default handler.
     ''' </summary>
     Private Sub llblPanelTitle_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblPanelTitle.LinkClicked
-        System.Diagnostics.Process.Start(Me.PanelHelpURL)
+        System.Diagnostics.Process.Start(Me.PanelHelpURL & Me.PanelHelpPageID)
     End Sub
     Private Sub llPlayVideo_Click(sender As Object, e As System.EventArgs) Handles llPlayVideo.Click
-        System.Diagnostics.Process.Start(Me.PanelHelpURL)
+        System.Diagnostics.Process.Start(Me.PanelHelpURL & Me.PanelHelpPageID)
     End Sub
     Private Sub llHelp_Click(sender As Object, e As System.EventArgs) Handles llHelp.Click
-        System.Diagnostics.Process.Start(Me.PanelHelpURL)
+        System.Diagnostics.Process.Start(Me.PanelHelpURL & Me.PanelHelpPageID)
     End Sub
 
     Private Sub mybase_Paint(ByVal sender As Object, _
       ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Dim graphicsObj As Graphics = e.Graphics
-        Dim myPen As New Pen(Me.BorderColor)
-        ' DrawRectangle with a 1-pixel pen covers width+1 pixels, hence the -1. A 750x230 panel
-        ' draws x 0..749 and y 0..229.
-        graphicsObj.DrawRectangle(myPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        Using myPen As New Pen(Me.BorderColor)
+            ' DrawRectangle with a 1-pixel pen covers width+1 pixels, hence the -1. A 750x230 panel
+            ' draws x 0..749 and y 0..229.
+            graphicsObj.DrawRectangle(myPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        End Using
     End Sub
 
 #End Region
