@@ -154,7 +154,7 @@ Partial Public Class usrSubEntityItemEditGallanex
             Return _RememberLastPosition
         End Get
         Set(value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 
@@ -348,7 +348,7 @@ Partial Public Class usrSubEntityItemEditGallanex
                 'It is still missing meaning we need to create the initial layout file
                 Dim DsDesigner As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, Me.FindForm, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
             End If
-            If File.Exists(CurrentLayoutFileName) Then Return False
+            If File.Exists(CurrentLayoutFileName) Then Return True
         Catch ex As Exception
             LogError.Write(ex, "CurrentlayoutFileExists")
         End Try
@@ -1426,8 +1426,8 @@ Partial Public Class usrSubEntityItemEditGallanex
             'Find all controls
             UnBindControls()
 
-            For Each cntrl As Control In Me.Controls
-                cntrl.Dispose()
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Me.Controls(i).Dispose()
             Next
             Me.Controls.Clear()
             BindingsControlsCompleted = False

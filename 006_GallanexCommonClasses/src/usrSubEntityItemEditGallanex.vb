@@ -143,7 +143,7 @@ Public Class usrSubEntityItemEditGallanex
             Return _RememberLastPosition
         End Get
         Set(ByVal Value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = Value
         End Set
     End Property
 
@@ -1360,15 +1360,16 @@ Public Class usrSubEntityItemEditGallanex
             ' before the window is captured.
             Windows.Forms.Application.DoEvents()
 
-            ' If Print throws, the lines below are skipped, so the nav bar stays hidden and the
-            ' background stays white.
-            PrintForm1.Print(Me.FindForm, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
+            Try
+                PrintForm1.Print(Me.FindForm, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
 
-            Me.usrPanelNavBar.Visible = True
-            Me.BackColor = cBackColor
+                Me.usrPanelNavBar.Visible = True
+                Me.BackColor = cBackColor
+            End Try
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
@@ -1536,8 +1537,8 @@ Public Class usrSubEntityItemEditGallanex
 
             UnBindControls()
 
-            For Each ctrl As Control In Me.Controls
-                ctrl.Dispose()
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Me.Controls(i).Dispose()
             Next
             Me.Controls.Clear()
 

@@ -106,7 +106,7 @@ Public Class usrSubEntityItemEditGallanex
             Return _RememberLastPosition
         End Get
         Set(ByVal value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = value
         End Set
     End Property
 
@@ -283,7 +283,7 @@ Public Class usrSubEntityItemEditGallanex
             End If
 
             If File.Exists(CurrentLayoutFileName) Then
-                Return False
+                Return True
             End If
 
         Catch ex As System.Exception

@@ -115,7 +115,7 @@ Public Property RememberLastPosition() As Boolean
         Return Me._RememberLastPosition
     End Get
     Set(ByVal Value As Boolean)
-        Me._RememberLastPosition = False
+        Me._RememberLastPosition = Value
     End Set
 End Property
 #End Region
@@ -1420,8 +1420,8 @@ End Property
 
                 CurrentLayoutFileName = LayoutFileNameAndPath
                 UnBindControls()
-                For Each ctrl As Control In Me.Controls
-                    ctrl.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
 
                 Me.Controls.Clear()
