@@ -382,10 +382,13 @@ Public Class ACTData
                         frmProgress.Focus()
                         frmProgress.Enabled = True
                         frmProgress.Invalidate()
+                        Dim DatabaseLocked As Boolean = False
                         Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+                        Try
                         ' The lock is taken before any Save, so all three field definitions
                         ' are written under one lock.
                         HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.CustomerDataAdmin)
+                        DatabaseLocked = True
                         frmProgress.lblTitle.Text = "Field: Longitude"
                         frmProgress.ProgressBar1.PerformStep()
                         Application.DoEvents()
@@ -423,12 +426,18 @@ Public Class ACTData
 
                         ' The unlock and schema refresh happen once, after all three saves.
                         HostFramework.Database.UnlockDatabase()
-                        HostFramework.Fields.RefreshSchema()
-                        frmProgress.Hide()
+                        DatabaseLocked = False
+                        frmProgress.Dispose()
                         frmProgress = Nothing
                         Application.DoEvents()
 
                         Return True
+                        Finally
+                            If DatabaseLocked Then HostFramework.Database.UnlockDatabase()
+                            If frmProgress IsNot Nothing Then frmProgress.Dispose()
+                            Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                            HostFramework.Fields.RefreshSchema()
+                        End Try
                     Else
 
                         Return False
@@ -473,8 +482,11 @@ Public Class ACTData
                         frmProgress.Focus()
                         frmProgress.Enabled = True
                         frmProgress.Invalidate()
+                        Dim DatabaseLocked As Boolean = False
                         Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+                        Try
                         HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.CustomerDataAdmin)
+                        DatabaseLocked = True
                         frmProgress.lblTitle.Text = "Field: Longitude"
                         frmProgress.ProgressBar1.PerformStep()
                         Application.DoEvents()
@@ -508,12 +520,18 @@ Public Class ACTData
                         Application.DoEvents()
 
                         HostFramework.Database.UnlockDatabase()
-                        HostFramework.Fields.RefreshSchema()
-                        frmProgress.Hide()
+                        DatabaseLocked = False
+                        frmProgress.Dispose()
                         frmProgress = Nothing
                         Application.DoEvents()
 
                         Return True
+                        Finally
+                            If DatabaseLocked Then HostFramework.Database.UnlockDatabase()
+                            If frmProgress IsNot Nothing Then frmProgress.Dispose()
+                            Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                            HostFramework.Fields.RefreshSchema()
+                        End Try
                     Else
 
                         Return False

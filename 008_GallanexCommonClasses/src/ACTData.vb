@@ -231,8 +231,11 @@ Public Class ACTData
 
                           ' Change notifications are suspended before locking, so other
                           ' listeners do not react to each field as it is saved.
+                          Dim DatabaseLocked As Boolean = False
                           Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
+                          Try
                           HostFramework.Database.LockDatabase(DatabaseLockReason.Toolkit)
+                          DatabaseLocked = True
 
                           ProgressBar1.lblTitle.Text = "Field: Longitude"
                           ProgressBar1.ProgressBar1.PerformStep()
@@ -265,16 +268,22 @@ Public Class ACTData
                           ProgressBar1.ProgressBar1.PerformStep()
                           System.Windows.Forms.Application.DoEvents()
                           HostFramework.Database.UnlockDatabase()
-                          ' The schema is refreshed after unlocking, so later field lookups can
-                          ' see the new fields.
-                          HostFramework.Fields.RefreshSchema()
-                          ProgressBar1.Hide()
+                          DatabaseLocked = False
+                          ProgressBar1.Dispose()
                           ProgressBar1 = Nothing
 
 
                           System.Windows.Forms.Application.DoEvents()
 
                           Return True
+                          Finally
+                              If DatabaseLocked Then HostFramework.Database.UnlockDatabase()
+                              If ProgressBar1 IsNot Nothing Then ProgressBar1.Dispose()
+                              Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                              ' The schema is refreshed after unlocking, so later field lookups can
+                              ' see the new fields.
+                              HostFramework.Fields.RefreshSchema()
+                          End Try
                       Else
                           Return False
                       End If
