@@ -47,6 +47,20 @@ Public Class ACTMenusStyles
 
         End Sub
 
+        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                If Me.m_Font IsNot Nothing Then
+                    Me.m_Font.Dispose()
+                    Me.m_Font = Nothing
+                End If
+                If Me.m_Icon IsNot Nothing Then
+                    Me.m_Icon.Dispose()
+                    Me.m_Icon = Nothing
+                End If
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
         Public Property Icon() As Icon
             Get
                 Return Me.m_Icon
@@ -127,6 +141,7 @@ Public Class ACTMenusStyles
                 'draw background
                 b = New SolidBrush(Color.White)
                 e.Graphics.FillRectangle(b, e.Bounds)
+                b.Dispose()
 
                 'draw icon
                 If (e.State And DrawItemState.Selected) Then
@@ -142,18 +157,22 @@ Public Class ACTMenusStyles
                     test.Width = test.Width - 2
 
                     test.Height = test.Height - 4
-                    ' Only this brush is flagged for disposal. System brushes are shared and must
+                    ' New brushes are flagged for disposal. System brushes are shared and must
                     ' never be disposed.
                     disposeBrush = True
 
                     ' Alpha 100 of 255 lets the white background show through the blue.
                     b = New SolidBrush(Color.FromArgb(100, 122, 150, 222))
                     e.Graphics.FillRectangle(b, test)
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), test)
+                    Using p As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(p, test)
+                    End Using
                     If (Me.isChecked = True) Then
                         ' The check mark is loaded from the embedded resource on every paint of a
                         ' checked item.
-                        e.Graphics.DrawIcon(GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using chk As Icon = GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(chk, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     Else
                         If Me.m_Icon IsNot Nothing Then
                             e.Graphics.DrawIcon(Me.m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
@@ -171,7 +190,9 @@ Public Class ACTMenusStyles
 
                     e.Graphics.FillRectangle(SystemBrushes.Control, rIconBack)
                     If (Me.isChecked = True) Then
-                        e.Graphics.DrawIcon(GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using chk As Icon = GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(chk, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     Else
                         If Me.m_Icon IsNot Nothing Then
                             e.Graphics.DrawIcon(Me.m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
@@ -179,6 +200,7 @@ Public Class ACTMenusStyles
                     End If
                     b = SystemBrushes.Menu
                     b = New SolidBrush(Color.White)
+                    disposeBrush = True
                     e.Graphics.FillRectangle(b, rBack)
 
                 End If
@@ -222,7 +244,9 @@ Public Class ACTMenusStyles
             ' The assembly name is prefixed, then everything up to the first dot is dropped. For
             ' assembly "A.B" and "MenuChecked.ico" the lookup is "B.MenuChecked.ico"; a dot-free
             ' assembly name leaves just "MenuChecked.ico".
-            Return New Icon(Assembly.GetExecutingAssembly.GetManifestResourceStream(strANDName.Substring(strANDName.IndexOf(".") + 1)))
+            Using s As System.IO.Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream(strANDName.Substring(strANDName.IndexOf(".") + 1))
+                Return New Icon(s)
+            End Using
         End Function
 
     End Class
@@ -247,6 +271,14 @@ Public Class ACTMenusStyles
             Me.m_Font.Dispose()
             Me.m_Font = Nothing
             MyBase.Dispose()
+        End Sub
+
+        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso Me.m_Font IsNot Nothing Then
+                Me.m_Font.Dispose()
+                Me.m_Font = Nothing
+            End If
+            MyBase.Dispose(disposing)
         End Sub
         Protected Overloads Overrides Sub OnMeasureItem(ByVal e As System.Windows.Forms.MeasureItemEventArgs)
             Dim sf As StringFormat = New StringFormat
@@ -290,7 +322,9 @@ Public Class ACTMenusStyles
 
                     b = New SolidBrush(Color.FromArgb(100, 122, 150, 222))
                     e.Graphics.FillRectangle(b, test)
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), test)
+                    Using p As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(p, test)
+                    End Using
 
                 Else
                     Dim ra As Rectangle = e.Bounds
@@ -302,7 +336,9 @@ Public Class ACTMenusStyles
                     rb.Y = rb.Y + 3
                     e.Graphics.FillRectangle(SystemBrushes.Control, ra)
                     b = SystemBrushes.Menu
-                    e.Graphics.DrawLine(New Pen(New SolidBrush(Color.FromArgb(172, 168, 153))), rb.X, rb.Y, rb.X + rb.Width, rb.Y)
+                    Using p As New Pen(Color.FromArgb(172, 168, 153))
+                        e.Graphics.DrawLine(p, rb.X, rb.Y, rb.X + rb.Width, rb.Y)
+                    End Using
 
                 End If
                 If (disposeBrush) Then

@@ -29,10 +29,6 @@ Public Class ACTMenusStyles
             m_Icon = icon
         End Sub
 
-        ''' <summary>
-        ''' This Overloads method runs only when called through an IconMenuItem reference. Through a
-        ''' MenuItem or IDisposable reference, only the base Dispose runs.
-        ''' </summary>
         Public Overloads Sub Dispose()
             m_Font.Dispose()
             m_Font = Nothing
@@ -41,6 +37,20 @@ Public Class ACTMenusStyles
             End If
             m_Icon = Nothing
             MyBase.Dispose()
+        End Sub
+
+        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                If m_Font IsNot Nothing Then
+                    m_Font.Dispose()
+                    m_Font = Nothing
+                End If
+                If m_Icon IsNot Nothing Then
+                    m_Icon.Dispose()
+                    m_Icon = Nothing
+                End If
+            End If
+            MyBase.Dispose(disposing)
         End Sub
 
         ''' <summary>
@@ -131,6 +141,7 @@ Public Class ACTMenusStyles
 
                 Dim brush As Brush = New SolidBrush(Color.White)
                 e.Graphics.FillRectangle(brush, e.Bounds)
+                brush.Dispose()
 
                 If (e.State And DrawItemState.Selected) <> 0 Then
                     Dim itemRect As Rectangle = e.Bounds
@@ -150,11 +161,15 @@ Public Class ACTMenusStyles
 
                     brush = New SolidBrush(Color.FromArgb(100, 122, 150, 222))
                     e.Graphics.FillRectangle(brush, imageRect)
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), imageRect)
+                    Using p As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(p, imageRect)
+                    End Using
 
                     If Me.isChecked Then
                         ' A new Icon is loaded from resources on every paint of a checked item.
-                        e.Graphics.DrawIcon(IconMenuItem.GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using chk As Icon = IconMenuItem.GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(chk, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     ElseIf (m_Icon IsNot Nothing) Then
                         e.Graphics.DrawIcon(m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
                     End If
@@ -171,13 +186,16 @@ Public Class ACTMenusStyles
                     ' rest of the row from x+24 in white.
                     e.Graphics.FillRectangle(SystemBrushes.Control, itemRect)
                     If Me.isChecked Then
-                        e.Graphics.DrawIcon(IconMenuItem.GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using chk As Icon = IconMenuItem.GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(chk, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     ElseIf (m_Icon IsNot Nothing) Then
                         e.Graphics.DrawIcon(m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
                     End If
                     brush = SystemBrushes.Menu
                     brush = New SolidBrush(Color.White)
                     e.Graphics.FillRectangle(brush, imageRect)
+                    brush.Dispose()
 
                 End If
                 If isSelected = True Then
@@ -233,7 +251,9 @@ Public Class ACTMenusStyles
             ' Builds "<assembly>.<name>", then drops everything up to the first dot. With assembly
             ' "A.B", "X.ico" becomes "B.X.ico". If the resource is absent, the stream is Nothing
             ' and constructing the Icon throws.
-            Return New Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(sIcon.Substring(sIcon.IndexOf(".") + 1)))
+            Using s As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(sIcon.Substring(sIcon.IndexOf(".") + 1))
+                Return New Icon(s)
+            End Using
         End Function
 
     End Class
@@ -256,6 +276,14 @@ Public Class ACTMenusStyles
             m_Font.Dispose()
             m_Font = Nothing
             MyBase.Dispose()
+        End Sub
+
+        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso m_Font IsNot Nothing Then
+                m_Font.Dispose()
+                m_Font = Nothing
+            End If
+            MyBase.Dispose(disposing)
         End Sub
 
         ''' <summary>
@@ -312,7 +340,9 @@ Public Class ACTMenusStyles
                     isSelected = True
                     brush = New SolidBrush(Color.FromArgb(100, 122, 150, 222))
                     e.Graphics.FillRectangle(brush, imageRect)
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), imageRect)
+                    Using p As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(p, imageRect)
+                    End Using
                 Else
                     Dim itemRect As Rectangle = e.Bounds
                     Dim imageRect As Rectangle
@@ -327,7 +357,9 @@ Public Class ACTMenusStyles
                     e.Graphics.FillRectangle(SystemBrushes.Control, itemRect)
                     brush = SystemBrushes.Menu
 
-                    e.Graphics.DrawLine(New Pen(New SolidBrush(Color.FromArgb(172, 168, 153))), imageRect.X, imageRect.Y, imageRect.X + imageRect.Width, imageRect.Y)
+                    Using p As New Pen(Color.FromArgb(172, 168, 153))
+                        e.Graphics.DrawLine(p, imageRect.X, imageRect.Y, imageRect.X + imageRect.Width, imageRect.Y)
+                    End Using
                 End If
                 If isSelected = True Then
                     brush.Dispose()
