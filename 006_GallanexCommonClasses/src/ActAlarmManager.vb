@@ -75,15 +75,22 @@ Public Class ActAlarmManager
         ' on, every tick treats the activity as due.
         Dim remindTime As Date = actActivity.OccurTime.AddMinutes(-actActivity.LeadMinutes)
         If remindTime > Now Then Continue For 'if the time is still in the future then do nothing
-        ' Caps calls at five due activities per tick. Activities already showing a toast still
-        ' count, because duplicates are filtered later in ShowToastCore.
-        If count >= 5 Then Exit For
-        count += 1
+        ' Caps calls at five due activities per tick. Activities already showing a toast or
+        ' still snoozed do not count; duplicates are filtered later in ShowToastCore.
+        Dim key As String = actActivity.ActivityId.ToString()
+        Dim isKnown As Boolean = FindToastByActivityId(key) IsNot Nothing OrElse
+          (snoozedActivities.ContainsKey(key) AndAlso Date.Now < snoozedActivities(key))
+        If Not isKnown Then
+          If count >= 5 Then Continue For
+          count += 1
+        End If
 
         ShowToast(actActivity)
       Next
     Catch ex As Exception
+      If alarmTimer IsNot Nothing Then alarmTimer.Stop()
       MessageBox.Show(ex.Message, "Impact")
+      If alarmTimer IsNot Nothing Then alarmTimer.Start()
     End Try
   End Sub
 
