@@ -396,7 +396,7 @@ Partial Public Class Activities
                                 If Not cduContacts Is Nothing Then
                                     If dsTasks.Tables("Contacts").Columns(colColumn.DataMember) Is Nothing Then
                                         If dsTasks.Tables("Contacts").Columns(colColumn.DataMember) Is Nothing Then
-                                            dsTasks.Tables("Contacts").Columns.Add(colColumn.DataMember, Type.GetType(cduContacts.PropertyType.FullName))
+                                            dsTasks.Tables("Contacts").Columns.Add(colColumn.DataMember, If(Type.GetType(cduContacts.PropertyType.FullName), Type.GetType("System.Object")))
                                         End If
                                     End If
                                 Else

@@ -357,7 +357,7 @@ Partial Public Class Activities
                                 Dim oFld As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByDataMember(HostFramework, mCol.DataMember)
                                 If Not oFld Is Nothing Then
                                     If dsTasks.Tables("Contacts").Columns(mCol.DataMember) Is Nothing Then
-                                        If dsTasks.Tables("Contacts").Columns(mCol.DataMember) Is Nothing Then dsTasks.Tables("Contacts").Columns.Add(mCol.DataMember, Type.GetType(oFld.PropertyType.FullName))
+                                        If dsTasks.Tables("Contacts").Columns(mCol.DataMember) Is Nothing Then dsTasks.Tables("Contacts").Columns.Add(mCol.DataMember, If(Type.GetType(oFld.PropertyType.FullName), Type.GetType("System.Object")))
                                     End If
                                 End If
                         End Select

@@ -277,7 +277,7 @@ Partial Public Class Activities
 
                                         If dsTasks.Tables("Contacts").Columns.Item(cColumn.DataMember) Is Nothing Then
                                             dsTasks.Tables("Contacts").Columns.Add(cColumn.DataMember, _
-                                            System.Type.GetType(oContactFieldDescriptor.PropertyType.FullName))
+                                            If(System.Type.GetType(oContactFieldDescriptor.PropertyType.FullName), System.Type.GetType("System.Object")))
 
                                         End If
                                     End If
