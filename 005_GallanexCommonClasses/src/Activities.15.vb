@@ -624,7 +624,7 @@ Partial Public Class Activities
 
             Return lContact
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -662,7 +662,7 @@ Partial Public Class Activities
 
             Return lContact
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function

@@ -58,9 +58,9 @@ Partial Public Class Activities
             Return cContactList
 
         Catch ex As Exception
-            ' Any error returns Nothing, so callers cannot tell a failure from an activity
+            ' Any error is passed on to the caller, so it is not mistaken for an activity
             ' that was not found.
-            Return Nothing
+            Throw
         End Try
 
 
@@ -103,8 +103,8 @@ Partial Public Class Activities
             Return cContactList
 
         Catch ex As Exception
-            ' Any error returns Nothing, as in the Guid overload.
-            Return Nothing
+            ' Any error is passed on to the caller, as in the Guid overload.
+            Throw
         End Try
 
 

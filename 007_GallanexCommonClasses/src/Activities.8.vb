@@ -468,9 +468,9 @@ Partial Public Class Activities
 
    Return True
   Catch ex As Exception
-   ' Any failure is reported as False instead of being rethrown, so callers cannot tell an error
-   ' from an activity that was not found.
-   Return False
+   ' Any failure is passed on to the caller, so it is not mistaken for an activity that was
+   ' not found.
+   Throw
   End Try
  End Function
 
@@ -489,7 +489,7 @@ Partial Public Class Activities
 
    Return True
   Catch ex As Exception
-   Return False
+   Throw
   End Try
  End Function
 

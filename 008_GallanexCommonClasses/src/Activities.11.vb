@@ -474,7 +474,7 @@ End Sub
             End If
             Return cContactList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 
@@ -504,7 +504,7 @@ End Sub
             End If
             Return cContactList
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
     End Function
 

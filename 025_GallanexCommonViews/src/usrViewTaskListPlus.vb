@@ -237,7 +237,11 @@ Partial Public Class UsrViewTaskList
 
     Private Sub mnuACT_Goto_contact_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuACT_Goto_contact.Click
         ' Uses the grid's current row, not the selection.
-        Gallanex.Common.Classes.Activities.GotoActivityContact(HostApplication, HostFramework, usrGridEXActivities.GridExActivities.GetRow(usrGridEXActivities.GridExActivities.Row).DataRow.item("ACTIVITY ActivityId"))
+        Try
+            Gallanex.Common.Classes.Activities.GotoActivityContact(HostApplication, HostFramework, usrGridEXActivities.GridExActivities.GetRow(usrGridEXActivities.GridExActivities.Row).DataRow.item("ACTIVITY ActivityId"))
+        Catch ex As Exception
+            LogError.Write(ex, "mnuACT_Goto_contact_Click")
+        End Try
     End Sub
 
     Private Sub mnuACT_Create_lookup_Click(ByVal sender As Object, ByVal e As Janus.Windows.UI.CommandBars.CommandEventArgs) Handles mnuACT_Create_lookup.Click
