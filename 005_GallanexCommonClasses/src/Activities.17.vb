@@ -57,7 +57,7 @@ Partial Public Class Activities
 
       If FieldName.ToUpper.StartsWith("ACTIVITY ") Then
         Select Case FieldName
-          Case "ACTIVITY ScheduledWith" : Return GetMultipleContactNames(HostFramework, Activity, DividerCharacter, ContactsDisplayType, ContactsDisplayOrder)
+          Case "ACTIVITY ScheduledWith" : If Activity.IsPrivate AndAlso Not Activity.IsLoggedUserOrganizer Then Return String.Empty Else Return GetMultipleContactNames(HostFramework, Activity, DividerCharacter, ContactsDisplayType, ContactsDisplayOrder)
           Case "ACTIVITY AccessorActivityId" : Return Activity.AccessorActivityId.ToString
           Case "ACTIVITY AccessorId" : Return Activity.AccessorId.ToString
           Case "ACTIVITY AccessorName" : Return Activity.AccessorName.ToString
@@ -326,9 +326,11 @@ Partial Public Class Activities
                     End If
                   Next
                 Catch ex As Exception
+                  LogError.Write(ex, "GetGridexColumnText:Visible:CONTACT")
+                  strResult = String.Empty
                 End Try
-                ' This return sits outside the inner Try. If reading one record throws, the values
-                ' gathered before the failure are still returned.
+                ' This return sits outside the inner Try. If reading one record throws, the error
+                ' is logged and the result is empty.
                 Return strResult
             End Select
           End If

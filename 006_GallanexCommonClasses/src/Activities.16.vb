@@ -46,12 +46,15 @@ Partial Public Class Activities
             End If
 
             If (FieldName.ToUpper.StartsWith("ACTIVITY ")) Then
-                ' Every field in this list is returned before the privacy check further down, so a
-                ' private activity shows these values to all users. The prefix test above ignores
+                ' Every field in this list except ScheduledWith is returned before the privacy check
+                ' further down, so a private activity shows these values to all users. The prefix test above ignores
                 ' case, but these cases match the exact mixed-case text, so a name that differs
                 ' only in case matches nothing and ends as an empty string.
                 Select Case FieldName
                     Case "ACTIVITY ScheduledWith"
+                        If Activity.IsPrivate AndAlso Not Activity.IsLoggedUserOrganizer Then
+                            Return String.Empty
+                        End If
                         Return GetMultipleContactNames(HostFramework, Activity, DividerCharacter, ContactsDisplayType, ContactsDisplayOrder)
                     Case "ACTIVITY AccessorActivityId"
                         Return Activity.AccessorActivityId.ToString
@@ -206,9 +209,8 @@ Partial Public Class Activities
                         Return Activity.UseAllDayBanner.ToString
                     Case Else
                         ' Only the time columns are split by whether the activity is timeless.
-                        ' ListDisplayOccurTime and ListDisplayOccurEndTime are only listed in the
-                        ' non-timeless branch. For a timeless activity they match nothing and the
-                        ' column shows empty.
+                        ' For a timeless activity, ListDisplayOccurTime and ListDisplayOccurEndTime
+                        ' show the text Timeless.
                         If (Activity.IsTimeless) Then
                             Select Case FieldName
                                 Case "ACTIVITY OccurTime"
@@ -217,6 +219,10 @@ Partial Public Class Activities
                                     Return Activity.OccurEndTime.ToString
                                 Case "ACTIVITY EndTime"
                                     Return Activity.EndTime.ToString
+                                Case "ACTIVITY ListDisplayOccurTime"
+                                    Return "Timeless"
+                                Case "ACTIVITY ListDisplayOccurEndTime"
+                                    Return "Timeless"
                                 Case "ACTIVITY StartTime"
                                     Return DateString.GetFormattedTime(Activity.StartTime.ToShortTimeString, HourFormat)
                                 Case "ACTIVITY TimeAndDurationString"
@@ -232,6 +238,8 @@ Partial Public Class Activities
                                     Return Activity.OccurTime.ToString
                                 Case "ACTIVITY OccurEndTime"
                                     Return Activity.OccurEndTime.ToString
+                                Case "ACTIVITY EndTime"
+                                    Return Activity.EndTime.ToString
                                 Case "ACTIVITY ListDisplayOccurTime"
                                     If (Activity.IsTimeless) Then
                                         Return "Timeless"
@@ -368,13 +376,15 @@ Partial Public Class Activities
                                             ' still adds a separator once the text is non-empty,
                                             ' but not at the start. For example, values "A", null,
                                             ' "C" give "A, , C", while null, "B" gives "B". If a
-                                            ' read throws, the text built so far is returned.
+                                            ' read throws, the error is logged and the result is empty.
                                             sReturnContact = IIf(sReturnContact = String.Empty, "", sReturnContact & ", ") & CType(fldContact.GetValue(c), Object).ToString
                                         Else
                                             sReturnContact = IIf(sReturnContact = String.Empty, "", sReturnContact & ", ") & ""
                                         End If
                                     Next
                                 Catch ex As Exception
+                                    LogError.Write(ex, "GetGridexColumnText:Visible:CONTACT")
+                                    sReturnContact = String.Empty
                                 End Try
                                 Return sReturnContact
                         End Select

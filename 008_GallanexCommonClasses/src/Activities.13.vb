@@ -56,7 +56,7 @@ Partial Public Class Activities
                 Select Case FieldName
                     ' Contact names follow the given display type, order and divider. Other fields
                     ' ignore these settings.
-                    Case "ACTIVITY ScheduledWith" : Return GetMultipleContactNames(HostFramework, Activity, DividerCharacter, ContactsDisplayType, ContactsDisplayOrder)
+                    Case "ACTIVITY ScheduledWith" : If Activity.IsPrivate AndAlso Not Activity.IsLoggedUserOrganizer Then Return String.Empty Else Return GetMultipleContactNames(HostFramework, Activity, DividerCharacter, ContactsDisplayType, ContactsDisplayOrder)
                     Case "ACTIVITY AccessorActivityId" : Return Activity.AccessorActivityId.ToString
                     Case "ACTIVITY AccessorId" : Return Activity.AccessorId.ToString
                     Case "ACTIVITY AccessorName" : Return Activity.AccessorName.ToString
@@ -170,7 +170,7 @@ Partial Public Class Activities
                 End If
                 ' Only the organizer sees the content fields below on a private activity; everyone
                 ' else gets an empty string. Fields returned above this point, such as
-                ' ScheduledWith, times and type, are shown whatever the privacy.
+                ' times and type, are shown whatever the privacy.
                 Dim CanViewActivity As Boolean = True
                 'Check if allowed to acces private
                 If Activity.IsPrivate Then
@@ -273,6 +273,8 @@ Partial Public Class Activities
                                         End If
                                     Next
                                 Catch ex As Exception
+                                    LogError.Write(ex, "GetGridexColumnText:Visible:CONTACT")
+                                    contactvalue = String.Empty
                                 End Try
                                 Return contactvalue
                         End Select
