@@ -333,9 +333,9 @@ Partial Public Class Activities
             ' that start with .res.
             Dim ResourceFiles As FileInfo() = arcsFolder.GetFiles("*.res")
             Dim ResourceFile As FileInfo
+            Dim SortIndex As Integer = 0
             For Each ResourceFile In ResourceFiles
                 SkipExisting = False
-                Dim i As Integer = 0
                 For Each R In NewRules.Tables(0).Rows
                     ' Rows are matched on Computer.JustFileNameNoExt of the file name, while Key
                     ' holds the full file name.
@@ -352,14 +352,14 @@ Partial Public Class Activities
                     NewRow("Column2") = Computer.JustFileNameNoExt(ResourceFile.Name)
                     NewRow("isEnabled") = True
                     NewRow("Key") = ResourceFile.Name
-                    NewRow("SortID") = i
+                    NewRow("SortID") = SortIndex
                     NewRules.Tables("Rules").Rows.Add(NewRow)
                     If NewRules.Tables("Rules").Rows.Count Then
                         ' The file is rewritten after each added row and once more after pruning.
                         NewRules.WriteXml(FileName, XmlWriteMode.WriteSchema)
                     End If
                 End If
-                i += 1
+                SortIndex += 1
             Next
             Dim arrRowToDelete As New ArrayList
             For i As Integer = 0 To NewRules.Tables(0).Rows.Count - 1
@@ -403,9 +403,9 @@ Partial Public Class Activities
             Dim SkipExisting As Boolean = False
             Dim R As DataRow
             Dim a As Act.Framework.ActivityResources.ActivityResource
+            Dim SortIndex As Integer = 0
             For Each a In HostFramework.ActivityResources.GetResources()
                 SkipExisting = False
-                Dim i As Integer = 0
                 For Each R In NewRules.Tables(0).Rows
                     If R("Column2") = a.Name Then
                         R("Key") = a.Name
@@ -420,7 +420,7 @@ Partial Public Class Activities
                     NewRow("Column2") = a.Name
                     NewRow("isEnabled") = True
                     NewRow("Key") = a.Name
-                    NewRow("SortID") = i
+                    NewRow("SortID") = SortIndex
                     NewRules.Tables("Rules").Rows.Add(NewRow)
 
                     With NewRules.Tables("Rules")
@@ -486,7 +486,7 @@ Partial Public Class Activities
                         NewRules.WriteXml(FileName, XmlWriteMode.WriteSchema)
                     End If
                 End If
-                i += 1
+                SortIndex += 1
             Next
             Dim arrRowToDelete As New ArrayList
             ' Any row whose Column2 matches no current resource name is removed. The resource list

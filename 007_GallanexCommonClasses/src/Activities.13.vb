@@ -243,7 +243,6 @@ Public Shared Function LoadCalendarResourcesSetsFromXML(FileName As String, Fold
         Dim SortID As Integer
         For Each FileResource As IO.FileInfo In Files
             HasFile = False
-            SortID = 0
             For Each RuleRow As DataRow In Rules.Tables(0).Rows
                 ' Rows are matched on the file name without its extension, so "Team.res" matches a
                 ' Column2 of "Team". Key is then refreshed to the full file name.
@@ -322,7 +321,6 @@ Public Shared Function LoadCalendarResourcesFromXML(HostFramework As ActFramewor
         Dim SortID As Integer = 0
         For Each Resource As ActivityResource In HostFramework.ActivityResources.GetResources
             HasResource = False
-            SortID = 0
             For Each RuleRow As DataRow In Rules.Tables(0).Rows
                 ' Matched by name, so a resource renamed in Act gets a new row and the old one is
                 ' dropped in the cleanup below.

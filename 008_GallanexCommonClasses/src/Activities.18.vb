@@ -62,11 +62,10 @@ Partial Public Class Activities
 
             Dim blnFound As Boolean = False
 
+            Dim SortId As Integer = 0
             For Each res As ActivityResources.ActivityResource In HostFramework.ActivityResources.GetResources
 
                 blnFound = False
-
-                Dim SortId As Integer = 0
 
                 For Each row As DataRow In myRules.Tables(0).Rows
 
