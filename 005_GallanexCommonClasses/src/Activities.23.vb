@@ -56,6 +56,7 @@ Partial Public Class Activities
           dr = CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, cEntityManagerRelation, Activity.ActivityId, ACTData.ACTTableName.TBL_ACTIVITY.ToString, Nothing, ACTData.GALLANEX_EXTENDED_ACTIVITY, False)
         Catch ex As Exception
           LogError.Write(ex, "EditActivityExtened:GetRelationRow")
+          Return False
         End Try
 
         ' No relation row yet. The sub-record is created and saved before the relation is looked

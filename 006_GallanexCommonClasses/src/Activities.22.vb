@@ -214,11 +214,12 @@ Partial Public Class Activities
                 Dim dr As DataRow = Nothing
 
                 Try
-                    ' If the lookup throws, dr stays Nothing, so a new linked record is
-                    ' created as if none existed.
+                    ' If the lookup throws, the error is logged and the method returns False
+                    ' without creating a linked record.
                     dr = CustomSubEntityRelations.GetRelationRow(HostFramework, EntityDataMode, cEntityManagerRelation, Activity.ActivityId, ACTData.ACTTableName.TBL_ACTIVITY.ToString, Nothing, ACTData.GALLANEX_EXTENDED_ACTIVITY, False)
                 Catch ex As Exception
                     Gallanex.Common.Utilities.LogError.Write(ex, "EditActivityExtened:GetRelationRow")
+                    Return False
                 End Try
 
                 If dr Is Nothing Then 'create sub entity if it doesn't already exist so the user can change these defaults.
@@ -311,10 +312,12 @@ Partial Public Class Activities
                 If PreferenceImpact.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
                     oEntityDialog.Show(HostApplication)
                     Return False
-                ElseIf oEntityDialog.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK Then
-                    Return True
                 Else
-                    Return False
+                    Try
+                        Return oEntityDialog.ShowDialog(HostApplication) = Windows.Forms.DialogResult.OK
+                    Finally
+                        oEntityDialog.Dispose()
+                    End Try
                 End If
 
             End If
