@@ -207,11 +207,10 @@ Partial Public Class Activities
                 End If
             End If
 
-            ' With bShowPrivate True, a Private >= "0" comparison is added. With False, no Private
-            ' criterion is added at all in this overload, whereas GetActivitiesForACTEntity adds
-            ' Private = 0 when ShowPrivate is False.
-            If bShowPrivate = True Then
-                Dim PrivateCriteria As New Act.Framework.Activities.ActivityComparisonFilterCriteria(PrivateDescript, Act.Framework.ComparisonFilterCriteria.Operation.GreaterThanOrEqual, "0")
+            ' With bShowPrivate True, no Private criterion is added. With False, only Private = 0
+            ' is kept, as GetActivitiesForACTEntity does when ShowPrivate is False.
+            If bShowPrivate = False Then
+                Dim PrivateCriteria As New Act.Framework.Activities.ActivityComparisonFilterCriteria(PrivateDescript, Act.Framework.ComparisonFilterCriteria.Operation.Equal, 0)
                 Criterias.Add(PrivateCriteria)
             End If
 
@@ -228,14 +227,16 @@ Partial Public Class Activities
                 Criterias.Add(ShowClearedCriteria)
             End If
 
-            ' This criterion is added on every call, so items whose IsTaskActivity is not 0 are
-            ' always excluded here.
-            Dim OutlookCriteria As New Act.Framework.Activities.ActivityComparisonFilterCriteria(OutlookDescript, Act.Framework.ComparisonFilterCriteria.Operation.Equal, 0)
-            Criterias.Add(OutlookCriteria)
+            ' Unless Outlook tasks are requested, items whose IsTaskActivity is not 0 are
+            ' excluded here.
+            If bShowOutlookTasks = False Then
+                Dim OutlookCriteria As New Act.Framework.Activities.ActivityComparisonFilterCriteria(OutlookDescript, Act.Framework.ComparisonFilterCriteria.Operation.Equal, 0)
+                Criterias.Add(OutlookCriteria)
+            End If
 
             ' The filter API takes a typed IActivityFilterCriteria array, so the ArrayList is
-            ' copied into one sized to its count. Here the count is at least 2, because the date
-            ' and IsTaskActivity criteria are always added.
+            ' copied into one sized to its count. Here the count is at least 1, because the date
+            ' criterion is always added.
             Dim aCriteria(Criterias.Count - 1) As IActivityFilterCriteria
             Criterias.CopyTo(aCriteria)
 
@@ -250,9 +251,8 @@ Partial Public Class Activities
 
             ' StartDate and EndDate are round-tripped through a current-culture string.
             ' DateTime.ToString() with no format keeps whole seconds only, so 23:59:59.999 arrives
-            ' as 23:59:59. The first-instance restriction is fixed at AllCompaniesAndContacts in
-            ' this call.
-            Return HostFramework.Activities.GetTaskListItems(ActivitySortCriteria, CType(aCriteria, Act.Framework.Activities.IActivityFilterCriteria()), CDate(StartDate.ToString), CDate(EndDate.ToString), Act.Framework.Activities.FirstInstanceRestriction.AllCompaniesAndContacts, False)
+            ' as 23:59:59. The first-instance restriction is the one the caller passed.
+            Return HostFramework.Activities.GetTaskListItems(ActivitySortCriteria, CType(aCriteria, Act.Framework.Activities.IActivityFilterCriteria()), CDate(StartDate.ToString), CDate(EndDate.ToString), iFirstOccuranceRestriction, False)
 
 
         Catch ex As Exception

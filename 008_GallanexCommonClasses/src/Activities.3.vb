@@ -313,8 +313,8 @@ Partial Public Class Activities
             End If
 
             ' Setup the private activities criteria.
-            If bShowPrivate Then
-                IsPrivateComparisonCriteria = New ActivityComparisonFilterCriteria(ActivityIsPrivateFieldDescriptor, ComparisonFilterCriteria.Operation.NotEqualTo, "0")
+            If Not bShowPrivate Then
+                IsPrivateComparisonCriteria = New ActivityComparisonFilterCriteria(ActivityIsPrivateFieldDescriptor, ComparisonFilterCriteria.Operation.EqualTo, "0")
                 ActivityFilterArray.Add(IsPrivateComparisonCriteria)
             End If
 
@@ -355,7 +355,7 @@ Partial Public Class Activities
 
             ' The date range is passed twice, once inside the filter array and once as separate
             ' start and end arguments.
-            Return HostFramework.Activities.GetTaskListItems(ActivitySortCriteria, ActivityFilterCrtieria, StartDate, EndDate, FirstInstanceRestriction.NextUpcoming, False)
+            Return HostFramework.Activities.GetTaskListItems(ActivitySortCriteria, ActivityFilterCrtieria, StartDate, EndDate, iFirstOccuranceRestriction, False)
 
         Catch ex As Exception
             Throw ex
