@@ -332,18 +332,21 @@ Namespace ActivityControls
         ''' </summary>
         Private Sub me_TxtChanged(sender As Object, e As EventArgs)
             Try
+                ' A cleared lookup has no value and is taken as No Alarm (-1).
+                Dim leadMinutes As Integer = -1
+                If LookUpEdit1.EditValue IsNot Nothing AndAlso Not IsDBNull(LookUpEdit1.EditValue) Then leadMinutes = CType(LookUpEdit1.EditValue, Integer)
                 If Activity Is Nothing Then
                     ' LeadMinutes must be set first because the next line reads it back to decide
                     ' IsAlarmed.
-                    ActivityTemplate.LeadMinutes = CType(LookUpEdit1.EditValue, Integer)
+                    ActivityTemplate.LeadMinutes = leadMinutes
                     ActivityTemplate.IsAlarmed = IIf(ActivityTemplate.LeadMinutes = -1, False, True)
                 Else
-                    Activity.LeadMinutes = CType(LookUpEdit1.EditValue, Integer)
+                    Activity.LeadMinutes = leadMinutes
                     Activity.IsAlarmed = IIf(Activity.LeadMinutes = -1, False, True)
                 End If
 
             Catch ex As Exception
-
+                Gallanex.Common.Utilities.LogError.Write(ex, "Alarm:me_TxtChanged")
             End Try
         End Sub
     End Class
