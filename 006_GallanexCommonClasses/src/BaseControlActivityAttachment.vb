@@ -86,10 +86,12 @@ Public Class BaseControlActivityAttachment
         End Get
         Set(ByVal value As Activity)
             _activity = value
-            ' With no attachment the link keeps whatever text it already had.
+            ' With no attachment the link is cleared.
             If _activity IsNot Nothing Then
                 If _activity.Attachment IsNot Nothing Then
                     Me.HyperLinkEdit1.Text = _activity.Attachment.DisplayName
+                Else
+                    Me.HyperLinkEdit1.Text = ""
                 End If
             End If
             ' At design time placeholder text is shown instead of real data.
@@ -339,6 +341,7 @@ Public Class BaseControlActivityAttachment
         bs = New SolidBrush(Me.BackGroundColor)
         rec = New Rectangle(0, 0, Me.Width, Me.Height)
         e.Graphics.FillRectangle(bs, rec)
+        bs.Dispose()
 
         Dim cp As New Pen(Me.BorderColor, Me.BorderSize)
         ' Inset keeps thick borders inside the control's bounds, so BorderSize grows the border
@@ -357,9 +360,9 @@ Public Class BaseControlActivityAttachment
             If Me.SoftenUnFocus Then
                 ' Unfocused text is drawn in FontColor shifted by FocusColorVar, so it renders
                 ' about 25 points darker per channel than the colour set.
-                Me.HyperLinkEdit1.ForeColor = Lighten(Me.FontColor, Me.FocusColorVar)
+                Me.HyperLinkEdit1.ForeColor = Lighten(If(Me.FontColor = Color.Transparent, Color.Black, Me.FontColor), Me.FocusColorVar)
             Else
-                Me.HyperLinkEdit1.ForeColor = Me.FontColor
+                Me.HyperLinkEdit1.ForeColor = If(Me.FontColor = Color.Transparent, Color.Black, Me.FontColor)
             End If
         End If
 
@@ -393,6 +396,7 @@ Public Class BaseControlActivityAttachment
             ' the rounded path. This needs the control to have a parent when it paints.
             Dim parBackColor As Pen = New Pen(Me.Parent.BackColor, 2)
             e.Graphics.DrawRectangle(parBackColor, 0.0F, 0.0F, Me.Width - 0.5F, Me.Height - 0.5F)
+            parBackColor.Dispose()
 
             Dim rectF1 As Rectangle = Me.ClientRectangle
             rectF1.X = rectF1.X
@@ -416,7 +420,9 @@ Public Class BaseControlActivityAttachment
                     e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                     ' Focus draws the path 2 px wide. Otherwise BorderSize is used, in the colour
                     ' set by the focus and hover checks above.
-                    e.Graphics.DrawPath(New Pen(br, drawWidth), pth)
+                    Using pathPen As New Pen(br, drawWidth)
+                        e.Graphics.DrawPath(pathPen, pth)
+                    End Using
                 End Using
             End Using
 
@@ -441,6 +447,7 @@ Public Class BaseControlActivityAttachment
         Else
             e.Graphics.DrawRectangle(cp, 0.0F, 0.0F, Me.Width - 0.5F, Me.Height - 0.5F)
         End If
+        cp.Dispose()
     End Sub
 
     '--------------------------------------------------------------------
@@ -506,8 +513,9 @@ Public Class BaseControlActivityAttachment
     End Sub
 
     Private Sub PanelIndicator_Click(sender As Object, e As EventArgs) Handles PanelIndicator.Click
-        ' Errors from the dialog or the framework are swallowed, leaving the link text as it stood
-        ' when the error occurred.
+        ' Errors from the dialog or the framework are reported, and the link text is put back as it
+        ' stood before the click.
+        Dim previousText As String = HyperLinkEdit1.Text
         Try
 
             Dim ofDialog As New OpenFileDialog
@@ -550,7 +558,7 @@ Public Class BaseControlActivityAttachment
                         mustSetAttachment = True
                     Else
                         'test if new version of the file..
-                        If Me.Activity.Attachment.DisplayName <> newAttachedfile.DisplayName Then
+                        If Me.Activity.Attachment.FileName <> HyperLinkEdit1.Text Then
                             mustSetAttachment = True
                         End If
                     End If
@@ -587,7 +595,8 @@ Public Class BaseControlActivityAttachment
 
             End If
         Catch ex As Exception
-
+            HyperLinkEdit1.Text = previousText
+            MessageBox.Show(ex.Message, "Impact", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
