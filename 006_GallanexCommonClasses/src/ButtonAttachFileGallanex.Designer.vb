@@ -67,6 +67,7 @@ Partial Class ButtonAttachFileGallanex
         'ButtonAttachFileGallanex
         '
         Me.Controls.Add(Me.PanelRightControls)
+        CType(Me.HyperLinkEdit1.Properties, System.ComponentModel.ISupportInitialize).EndInit()
 
     End Sub
 
