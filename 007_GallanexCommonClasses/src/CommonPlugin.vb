@@ -55,6 +55,8 @@ Public Class CommonPlugin
 
     Private Sub Plugin_OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad
         Try
+            RemoveHandler ACTAPP.AfterLogon, AddressOf ACTAPP_AfterLogon
+            RemoveHandler ACTAPP.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         Catch ex As Exception
         End Try
     End Sub
