@@ -193,11 +193,9 @@ Public Class Companies
 
                 Dim ContactAll As Act.Framework.Contacts.ContactList
                 ContactAll = HostFramework.Contacts.GetContacts(Nothing)
-                ' The upper bound is the total contact count minus (collected IDs - 1), so the
-                ' array has Count - Length + 2 slots. For example, 10 contacts and 3 collected IDs
-                ' give an upper bound of 8, which is 9 slots. A contact that appears under more
-                ' than one company list is counted once for each appearance in ParentCompanyIDs.
-                Dim ContactArray(CInt(CType(ContactAll, Act.Shared.Collections.DataList(Of Act.Shared.Collections.IData)).Count) - (ParentCompanyIDs.Length() - 1)) As Guid
+                ' The array has a slot for every contact, so none that was not collected is
+                ' left out; unused slots stay Guid.Empty.
+                Dim ContactArray(CInt(CType(ContactAll, Act.Shared.Collections.DataList(Of Act.Shared.Collections.IData)).Count)) As Guid
                 Dim recidx As Integer = 0
                 For Each Contact As Act.Framework.Contacts.Contact In ContactAll
                     Dim found As Boolean = False
@@ -212,9 +210,6 @@ Public Class Companies
                     Next
                     If found = False Then
                         Try
-                            ' A write past the end of ContactArray throws, and the catch below
-                            ' swallows it. That contact is left out and the loop goes on with the
-                            ' next one.
                             ContactArray(recidx) = Contact.ID
                             recidx = recidx + 1
                         Catch ex As Exception
@@ -263,9 +258,8 @@ Public Class Companies
 
                 Dim OpportunityAll As Act.Framework.Opportunities.OpportunityList
                 OpportunityAll = HostFramework.Opportunities.GetOpportunities(Nothing)
-                ' This is sized like ContactArray in GetContacts. For example, 10 opportunities
-                ' and 3 collected IDs give an upper bound of 10 - 2 = 8, which is 9 slots.
-                Dim OpportunityArray(CInt(CType(OpportunityAll, Act.Shared.Collections.DataList(Of Act.Shared.Collections.IData)).Count) - (ParentCompanyIDs.Length() - 1)) As Guid
+                ' This is sized like ContactArray in GetContacts.
+                Dim OpportunityArray(CInt(CType(OpportunityAll, Act.Shared.Collections.DataList(Of Act.Shared.Collections.IData)).Count)) As Guid
                 Dim recidx As Integer = 0
                 For Each Opportunity As Act.Framework.Opportunities.Opportunity In OpportunityAll
                     Dim found As Boolean = False
@@ -278,8 +272,6 @@ Public Class Companies
                     Next
                     If found = False Then
                         Try
-                            ' A write past the end of OpportunityArray is caught below. That
-                            ' opportunity is dropped and the loop carries on.
                             OpportunityArray(recidx) = Opportunity.ID
                             recidx = recidx + 1
                         Catch ex As Exception
@@ -301,11 +293,11 @@ Public Class Companies
     ''' </summary>
     ''' <returns>Datatable of company schema</returns>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
+        Dim CurrentConnection As OleDbConnection = New OleDbConnection
+        Dim CurrentConnectionDataReader As OleDbDataReader = Nothing
         Try
-            Dim CurrentConnection As OleDbConnection = New OleDbConnection
             Dim CurrentConnectionCommand As OleDbCommand = New OleDbCommand
             Dim CurrentConnectionDataTable As DataTable
-            Dim CurrentConnectionDataReader As OleDbDataReader
             CurrentConnection.ConnectionString = CurrentConnectionString
             CurrentConnection.Open()
             CurrentConnectionCommand.Connection = CurrentConnection
@@ -341,6 +333,8 @@ Public Class Companies
         Catch ex As Exception
             Throw ex
         Finally
+            If CurrentConnectionDataReader IsNot Nothing Then CurrentConnectionDataReader.Close()
+            CurrentConnection.Close()
         End Try
 
     End Function
@@ -380,7 +374,7 @@ Public Class Companies
                             Case FieldDataType.Picture
                                 Using ms As New MemoryStream
                                     cFieldDescriptor.GetValue(Company).Save(ms, ImageFormat.Bmp)
-                                    cRow(TablePrefix & cFieldDescriptor.ColumnName) = ms.GetBuffer
+                                    cRow(TablePrefix & cFieldDescriptor.ColumnName) = ms.ToArray
                                 End Using
                             Case Else
                                 ' Only in this branch is a missing column skipped quietly rather
@@ -456,7 +450,7 @@ Public Class Companies
                     Case Else
                         'not found just continue
                 End Select
-                cFieldDescriptor = GetCompanyFieldDescriptorByDisplayName(HostFramework, sFieldName)
+                If cFieldDescriptor Is Nothing Then cFieldDescriptor = GetCompanyFieldDescriptorByDisplayName(HostFramework, sFieldName)
                 If Not cFieldDescriptor Is Nothing Then GoTo Found
 
             Catch ex As Exception
@@ -800,14 +794,13 @@ Found:
                         End Try
                     Case Is = FieldDataType.Currency
                         Try
-                            ' CInt rounds to a whole number with ties going to the even number.
-                            ' For example, 12.5 becomes 12, which is then formatted with the
-                            ' current culture's currency format.
-                            iIntValue = CInt(cFieldDescriptor.GetValue(CurrentCompany))
-                            If iIntValue = Nothing Then
+                            ' The value is kept as a decimal and formatted with the current
+                            ' culture's currency format.
+                            cDecValue = CDec(cFieldDescriptor.GetValue(CurrentCompany))
+                            If cDecValue = Nothing Then
                                 sReturnString = ""
                             Else
-                                sReturnString = iIntValue.ToString("c")
+                                sReturnString = cDecValue.ToString("c")
                             End If
                         Catch ex As Exception
                         End Try
@@ -887,7 +880,9 @@ Found:
             If sReturnString = String.Empty Then
                 sReturnString = sEmptyReturnStringValue
             End If
-            sReturnString = RTF.ConvertMEMOtoASC(sReturnString, New System.Windows.Forms.RichTextBox())
+            Using rtbConvert As New System.Windows.Forms.RichTextBox()
+                sReturnString = RTF.ConvertMEMOtoASC(sReturnString, rtbConvert)
+            End Using
 
             If sReturnString = String.Empty Then
                 sReturnString = sEmptyReturnStringValue

@@ -18,6 +18,8 @@ Public Class Companies
     '         the recordset can be run.
     '--------------------------------------------------------------------------------------------
     Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As System.Data.DataTable
+        Dim cn As System.Data.OleDb.OleDbConnection = Nothing
+        Dim dr As System.Data.OleDb.OleDbDataReader = Nothing
 #If Not DEBUG Then
     ' In DEBUG builds this Try is compiled out, so errors surface from the failing line; in
     ' release builds they are rethrown from the Catch.
@@ -25,8 +27,6 @@ Public Class Companies
 #End If
 
         Dim cmd As System.Data.OleDb.OleDbCommand
-        Dim cn As System.Data.OleDb.OleDbConnection
-        Dim dr As System.Data.OleDb.OleDbDataReader
         Dim dt As System.Data.DataTable
 
         Dim dc As System.Data.DataColumn
@@ -84,6 +84,9 @@ Public Class Companies
 #If Not DEBUG Then
     Catch ex As Exception
         Throw ex
+    Finally
+        If dr IsNot Nothing Then dr.Close()
+        If cn IsNot Nothing Then cn.Close()
     End Try
 #End If
     End Function
@@ -128,7 +131,7 @@ Public Class Companies
                                 ' relies on picture values being images. The column receives
                                 ' the BMP-encoded bytes.
                                 cField.GetValue(Company).Save(oStream, System.Drawing.Imaging.ImageFormat.Bmp)
-                                cRow(TablePrefix & cField.ColumnName) = oStream.GetBuffer()
+                                cRow(TablePrefix & cField.ColumnName) = oStream.ToArray()
                             End Using
                             Exit Select
                         Case Else
@@ -537,14 +540,13 @@ Public Class Companies
                     Exit Select
                 Case Act.Framework.Database.FieldDataType.Money
                     Try
-                        ' The Integer conversion rounds fractional amounts before formatting,
-                        ' e.g. 12.5 becomes 12 and 13.5 becomes 14. "c" then applies the
-                        ' current culture's currency format.
-                        iValue = CType(ACTFD.GetValue(CurrentCompany), Integer)
-                        If iValue = 0 Then
+                        ' The amount keeps its cents; "c" applies the current culture's currency
+                        ' format.
+                        Dim mValue As Decimal = CType(ACTFD.GetValue(CurrentCompany), Decimal)
+                        If mValue = 0 Then
                             sTempValue = ""
                         Else
-                            sTempValue = iValue.ToString("c")
+                            sTempValue = mValue.ToString("c")
                         End If
                     Catch ex As Exception
 
@@ -647,9 +649,10 @@ Public Class Companies
                 ' The match is case-sensitive and requires the value to begin exactly with
                 ' "{\rtf".
                 If sTempValue.Substring(0, 5) = "{\rtf" Then
-                    Dim RTFBox As New RichTextBox
-                    RTFBox.Rtf = sTempValue
-                    sTempValue = RTFBox.Text
+                    Using RTFBox As New RichTextBox
+                        RTFBox.Rtf = sTempValue
+                        sTempValue = RTFBox.Text
+                    End Using
                 Else
                     'This is Text
                     sTempValue = sTempValue

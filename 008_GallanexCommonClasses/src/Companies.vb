@@ -189,8 +189,9 @@ Public Class Companies
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
         '   get a data table with no actual data.  Basically read from the schema
+        Dim cConn As New OleDbConnection
+        Dim cRdr As OleDbDataReader = Nothing
         Try
-            Dim cConn As New OleDbConnection
             Dim cComm As New OleDbCommand
 
             cConn.ConnectionString = CurrentConnectionString
@@ -201,7 +202,7 @@ Public Class Companies
             cComm.CommandText = "SELECT * FROM COMPANY"
 
             ' SchemaOnly asks the provider for column metadata only, so no rows are read.
-            Dim cRdr As OleDbDataReader = cComm.ExecuteReader(CommandBehavior.SchemaOnly)
+            cRdr = cComm.ExecuteReader(CommandBehavior.SchemaOnly)
 
             Dim SchemaTable As DataTable = cRdr.GetSchemaTable()
 
@@ -237,6 +238,8 @@ Public Class Companies
         Catch ex As Exception
             Throw ex
         Finally
+            If cRdr IsNot Nothing Then cRdr.Close()
+            cConn.Close()
         End Try
     End Function
 
@@ -280,7 +283,7 @@ Public Class Companies
 
                                     ' Images are written as BMP bytes.
                                     cField.GetValue(Company).Save(ms, Imaging.ImageFormat.Bmp)
-                                    cRow(TablePrefix & cField.ColumnName) = ms.GetBuffer
+                                    cRow(TablePrefix & cField.ColumnName) = ms.ToArray
                                 End Using
                             Case Else
                                 ' Only this branch checks that the target column exists. Memo and
@@ -377,7 +380,7 @@ Public Class Companies
 
                 End Select
                 '-- TASK 1522
-                cField = HostFramework.Companies.GetCompanyFieldDescriptor(sFieldName, Act.Framework.MutableEntities.FieldNameType.Full)
+                If cField Is Nothing Then cField = HostFramework.Companies.GetCompanyFieldDescriptor(sFieldName, Act.Framework.MutableEntities.FieldNameType.Full)
 
                 If cField IsNot Nothing Then Return cField
 
@@ -702,15 +705,14 @@ Public Class Companies
 
                 Case FieldDataType.Money
                     Try
-                        ' CInt rounds to a whole number with banker's rounding, so 12.5 gives 12
-                        ' and 13.5 gives 14. The "c" format then applies the current culture's
+                        ' The amount keeps its cents; the "c" format applies the current culture's
                         ' currency.
-                        iCurrentNum = CInt(cField.GetValue(CurrentCompany))
+                        Dim cMoney As Decimal = CDec(cField.GetValue(CurrentCompany))
 
-                        If iCurrentNum = Nothing Then
+                        If cMoney = Nothing Then
                             sReturnValue = ""
                         Else
-                            sReturnValue = iCurrentNum.ToString("c")
+                            sReturnValue = cMoney.ToString("c")
                         End If
 
 
@@ -806,9 +808,10 @@ Public Class Companies
             ' returns only its visible words.
             If sReturnValue.Length >= 5 Then
                 If sReturnValue.StartsWith("{\rtf") Then
-                    Dim rtfFix As New RichTextBox
-                    rtfFix.Rtf = sReturnValue
-                    sReturnValue = rtfFix.Text
+                    Using rtfFix As New RichTextBox
+                        rtfFix.Rtf = sReturnValue
+                        sReturnValue = rtfFix.Text
+                    End Using
 
                 Else
                     sReturnValue = sReturnValue
