@@ -25,8 +25,8 @@ Partial Public Class Contacts
 
     ''' <summary>
     ''' For each row, look up the note by NOTEID. If none exists, create it, fill it from the row's
-    ''' columns and save it. For an existing note, only its ContactList is reassigned; Update is
-    ''' called only for created notes.
+    ''' columns and save it. For an existing note, only its ContactList is reassigned and the
+    ''' note is then saved.
     ''' </summary>
     Public Shared Sub RestoreNote(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal tbl As DataTable, ByVal cContact As Act.Framework.Contacts.Contact)
         Try
@@ -162,8 +162,8 @@ Partial Public Class Contacts
                         End Select
                     Next   'Next Column
 
-                    nTemp.Update()
                 End If
+                nTemp.Update()
             Next    'Next row
         Catch ex As Exception
             ' A failure outside the per-field Try blocks stops the remaining rows and is logged.
