@@ -186,16 +186,16 @@ Partial Public Class Contacts
                   cHistory.StartTime = CDate(r.Item("START_DATE_TIME"))
                   cHistory.EndTime = CDate(r.Item("END_DATE_TIME"))
                 Catch ex As Exception
-                  Debugger.Break()
+                  If Debugger.IsAttached Then Debugger.Break()
                 End Try
 
             End Select
           Next
 
-          ' Update is reached only for new histories. For an existing history, the only change
-          ' in this method is the ContactList assignment above.
-          cHistory.Update()
         End If
+        ' Update is reached for every history. For an existing history, the only change
+        ' in this method is the ContactList assignment above.
+        cHistory.Update()
 
       Next
 
