@@ -38,9 +38,8 @@ Partial Public Class Contacts
 				' THE ACCESSORID = user id. 
 				For Each r As DataRow In tbl.Rows
 					gActivityAccessorId = tbl.Rows.Item(0)(tbl.Columns.Item("ACTIVITYID"))
-					cLastActivity = Activities.GetLastActivityCreated(HostFramework)
-					' The activity is built only when GetLastActivityCreated returns Nothing.
-					' Otherwise no new template is created for this row.
+					cLastActivity = Nothing
+					' A new activity template is built for every row.
 					If cLastActivity Is Nothing Then ' The activity is not there.
 						' The base activity is created here.
 						aXrefTemplate = HostFramework.Activities.CreateActivity(HostFramework.Activities.GetActivityType(r("ACTIVITY_TYPE")))
@@ -253,7 +252,7 @@ Partial Public Class Contacts
 							Case "REGARDING"
 								' Prior to 11. Just use the subject. . 
 								Try
-									aXrefTemplate.Regarding = tbl.Rows.Item(0)("REGARDING")
+									aXrefTemplate.Regarding = r("REGARDING")
 								Catch ex As Exception
 
 								End Try
