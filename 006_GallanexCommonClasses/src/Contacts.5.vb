@@ -243,9 +243,10 @@ Partial Public Class Contacts
                                               , "Contact_New", IIf(prefsToolkit.SharedPreferences = "TRUE", True, False), String.Empty)
 
         Dim Entitygridex As New Janus.Windows.GridEX.GridEX()
+        Dim contactEditForm As frmActEntityEditGallanex = Nothing
 
         Try
-            Dim contactEditForm As New frmActEntityEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, contactList)
+            contactEditForm = New frmActEntityEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, contactList)
 
             If contactEditForm IsNot Nothing Then
 
@@ -277,6 +278,9 @@ Partial Public Class Contacts
         Catch ex As Exception
             LogError.Write(ex, "GetProjectEntityName")
             GoTo NoResultExit
+        Finally
+            If contactEditForm IsNot Nothing Then contactEditForm.Dispose()
+            Entitygridex.Dispose()
         End Try
         Exit Function
 
@@ -325,7 +329,7 @@ NoResultExit:
             Throw ex
         End Try
 
-        Return False
+        Return True
 
     End Function
 
@@ -589,8 +593,7 @@ NoResultExit:
                         Exit For
                     End If
                 Next
-                ' The new form is held only in frmEditGallanex; the ByRef frmContactEditGallanex
-                ' is left as passed.
+                ' The new form is also handed back through the ByRef frmContactEditGallanex.
                 frmEditGallanex = New frmSubEntityItemEditGallanex(HostApplication _
                                                            , HostFramework _
                                                            , ACTData.ACTTableName.TBL_CONTACT _
@@ -605,6 +608,7 @@ NoResultExit:
                                                            , prefsEntityView _
                                                            , prefsToolkit _
                                                            , CurrentLayoutFileNameandPath)
+                frmContactEditGallanex = frmEditGallanex
 
 
             Else

@@ -244,6 +244,7 @@ Public Class Contacts
                                                         prefsEntityView, _
                                                         prefsToolkit, _
                                                         CurrentLayoutFileNameandPath)
+                frmContactEditGallanex = frmEditGallanex
             Else
 
                 frmEditGallanex = frmContactEditGallanex
