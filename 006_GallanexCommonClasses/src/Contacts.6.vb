@@ -304,7 +304,8 @@ Partial Public Class Contacts
             Throw ex
 
         Finally
-
+            If oReader IsNot Nothing Then oReader.Close()
+            If oConn IsNot Nothing Then oConn.Close()
         End Try
 
 
@@ -322,7 +323,7 @@ Partial Public Class Contacts
                                                                                 New Act.Shared.Collections.SortCriteria(oFD, System.ComponentModel.ListSortDirection.Ascending), _
                                                                                 New Act.Shared.Collections.SortCriteria(oFD2, System.ComponentModel.ListSortDirection.Ascending)}
 
-            Dim oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
+            Using oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
             ' The extra list columns are added when the dialog activates, because the list
             ' control inside the dialog is used there.
             AddHandler oform.Activated, AddressOf oformPicker_Activated
@@ -336,6 +337,7 @@ Partial Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -354,7 +356,7 @@ Partial Public Class Contacts
                                                                                 New Act.Shared.Collections.SortCriteria(oFD, System.ComponentModel.ListSortDirection.Ascending), _
                                                                                 New Act.Shared.Collections.SortCriteria(oFD2, System.ComponentModel.ListSortDirection.Ascending)}
 
-            Dim oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
+            Using oform As Act.UI.Contacts.ContactPickerDialog = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(mSortCriteria), SelectedContacts)
             AddHandler oform.Activated, AddressOf oformPicker_Activated
             oform.SelectedContactRequired = True
             oform.Text = "Select Contacts"
@@ -365,6 +367,7 @@ Partial Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -380,6 +383,7 @@ Partial Public Class Contacts
         ' This handler uses the shared CommonPlugin.ACTFM, not the framework passed to the
         ' picker. If it is Nothing, no columns are added.
         If Not CommonPlugin.ACTFM Is Nothing Then
+            RemoveHandler DirectCast(sender, Form).Activated, AddressOf oformPicker_Activated
             With CommonPlugin.ACTFM
 
                 ' Address, phone, email and category fields are appended in this order. A
@@ -560,7 +564,7 @@ Partial Public Class Contacts
                     i += 1
                 End If
             Next
-
+            ReDim Preserve mContactList(i - 1)
 
             ' No sort criteria are passed, so the order of the returned list is the one
             ' GetContactsByID uses.
@@ -609,6 +613,7 @@ Partial Public Class Contacts
                     iCounter += 1
                 End If
             Next
+            ReDim Preserve cSelectionList(iCounter - 1)
 
             Return HostFramework.Contacts.GetContactsByID(Nothing, cSelectionList)
 

@@ -22,12 +22,12 @@ Public Class Contacts
     ''' OleDb string for a source with a CONTACT table.
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
+        Dim conn As OleDb.OleDbConnection = Nothing
+        Dim myReader As OleDb.OleDbDataReader = Nothing
         Try
             Dim cmd As OleDb.OleDbCommand
-            Dim conn As OleDb.OleDbConnection
             Dim dt, dtSchema As DataTable, dcol As DataColumn
 
-            Dim myReader As OleDb.OleDbDataReader
             Dim colNames As List(Of DataColumn)
 
             Dim cRow As System.Data.DataRow
@@ -77,6 +77,9 @@ Public Class Contacts
             Return dt
         Catch Exp As Exception
             Throw (Exp)
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            If conn IsNot Nothing Then conn.Close()
         End Try
 
     End Function
@@ -102,7 +105,7 @@ Public Class Contacts
 
 
             'Get the ACT contact
-            Dim oFormPicker As New ContactPickerDialog(CommonPlugin.ACTAPP, _
+            Using oFormPicker As New ContactPickerDialog(CommonPlugin.ACTAPP, _
                                                      HostFramework.Contacts.GetContacts(SortCriteria), _
                                                      SelectedContacts)
             ' The handler adds business address, phone, email and category fields to the picker's
@@ -127,6 +130,7 @@ Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
 
         Catch e As Exception
             Throw (e)
@@ -149,7 +153,7 @@ Public Class Contacts
 
 
             'Get the ACT contact
-            Dim oFormPicker As New ContactPickerDialog(CommonPlugin.ACTAPP, _
+            Using oFormPicker As New ContactPickerDialog(CommonPlugin.ACTAPP, _
                                                      HostFramework.Contacts.GetContacts(SortCriteria), _
                                                      SelectedContacts)
             AddHandler oFormPicker.Activated, AddressOf oformPicker_Activated
@@ -169,6 +173,7 @@ Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
 
         Catch e As Exception
             Throw (e)
@@ -184,6 +189,7 @@ Public Class Contacts
     Public Shared Sub oformPicker_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim oGrid As Object = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
         Dim oFieldCode As ContactFieldDescriptor
+        RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
 
         ' Descriptors come from CommonPlugin.ACTFM, not from the framework passed to the picker
         ' methods.
@@ -350,6 +356,7 @@ Public Class Contacts
                     iCounter += 1
                 End If
             Next
+            ReDim Preserve guilist(iCounter - 1)
 
             Return HostFramework.Contacts.GetContactsByID(Nothing, guilist)
 
@@ -396,7 +403,7 @@ Public Class Contacts
                     iCounter += 1
                 End If
             Next
-
+            ReDim Preserve guilist(iCounter - 1)
 
             Return HostFramework.Contacts.GetContactsByID(Nothing, guilist)
 

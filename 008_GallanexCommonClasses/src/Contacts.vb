@@ -506,10 +506,11 @@ Public Class Contacts
         End Try
     End Function
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As System.Data.DataTable
+        Dim cnImportDataFileConnection As New System.Data.OleDb.OleDbConnection
+        Dim drImportFileReader As System.Data.OleDb.OleDbDataReader = Nothing
         Try
             Dim dtReturnDatatable As DataTable
 
-            Dim cnImportDataFileConnection As New System.Data.OleDb.OleDbConnection
             Dim cmCommand As New OleDb.OleDbCommand
             cnImportDataFileConnection.ConnectionString = CurrentConnectionString
             cnImportDataFileConnection.Open()
@@ -519,7 +520,7 @@ Public Class Contacts
 
             ' SchemaOnly returns column metadata without reading any rows. The source must contain
             ' a table named CONTACT.
-            Dim drImportFileReader As System.Data.OleDb.OleDbDataReader = cmCommand.ExecuteReader(CommandBehavior.SchemaOnly)
+            drImportFileReader = cmCommand.ExecuteReader(CommandBehavior.SchemaOnly)
 
             Dim dtImportTable As DataTable = drImportFileReader.GetSchemaTable
             ' Create the Target Table for the Preview
@@ -549,6 +550,8 @@ Public Class Contacts
         Catch ex As Exception
             Throw ex
         Finally
+            If drImportFileReader IsNot Nothing Then drImportFileReader.Close()
+            cnImportDataFileConnection.Close()
         End Try
     End Function
     ''' <summary>
@@ -563,7 +566,7 @@ Public Class Contacts
             Dim SortCriteria() As Act.Shared.Collections.SortCriteria = _
                 {New Act.Shared.Collections.SortCriteria(oLastNameSortCriteria, ListSortDirection.Ascending), _
                  New Act.Shared.Collections.SortCriteria(oFirstNameSortCriteria, ListSortDirection.Ascending)}
-            Dim oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
+            Using oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
 
             AddHandler oformPicker.Activated, AddressOf oformPicker_Activated
             ' SelectedContactRequired is set on the dialog before it is shown.
@@ -580,6 +583,7 @@ Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -598,7 +602,7 @@ Public Class Contacts
             Dim SortCriteria() As Act.Shared.Collections.SortCriteria = _
                 {New Act.Shared.Collections.SortCriteria(oLastNameSortCriteria, ListSortDirection.Ascending), _
                  New Act.Shared.Collections.SortCriteria(oFirstNameSortCriteria, ListSortDirection.Ascending)}
-            Dim oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
+            Using oformPicker As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
 
             AddHandler oformPicker.Activated, AddressOf oformPicker_Activated
             oformPicker.SelectedContactRequired = True
@@ -614,6 +618,7 @@ Public Class Contacts
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -629,6 +634,7 @@ Public Class Contacts
         ' passed to the picker. It reads the shared CommonPlugin.ACTFM instead and does nothing
         ' when that is Nothing.
         If Not CommonPlugin.ACTFM Is Nothing Then
+            RemoveHandler DirectCast(sender, Form).Activated, AddressOf oformPicker_Activated
             Dim oContactFieldDescriptor As ContactFieldDescriptor
             With CommonPlugin.ACTFM
                 oContactFieldDescriptor = .Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_LINE1", True)
@@ -777,6 +783,7 @@ Public Class Contacts
                     iCountUserItems = iCountUserItems + 1
                 End If
             Next
+            ReDim Preserve lContactID(iCountUserItems - 1)
             Return HostFramework.Contacts.GetContactsByID(Nothing, lContactID)
 
         Catch ex As Exception
@@ -818,6 +825,7 @@ Public Class Contacts
                         iCountUserItems = iCountUserItems + 1
                     End If
                 Next
+                ReDim Preserve lContactUserID(iCountUserItems - 1)
                 Return HostFramework.Contacts.GetContactsByID(Nothing, lContactUserID)
 
             End If
