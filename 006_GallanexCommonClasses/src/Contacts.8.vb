@@ -91,7 +91,7 @@ Partial Public Class Contacts
                     Dim sTableName As String = sFieldName.Substring(0, sFieldName.IndexOf("."))
                     Dim sColName As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
                     If oFieldDescriptor Is Nothing Then
-                        oFieldDescriptor = GetContactFieldDescriptorByColumnName(HostFramework, sFieldName)
+                        oFieldDescriptor = GetContactFieldDescriptorByColumnName(HostFramework, sColName)
                     End If
                 End If
                 '******* Look for ColumnName Value after Contact name

@@ -1382,7 +1382,7 @@ Public Class Contacts
 
 
                     If cContactFieldDescriptor Is Nothing Then
-                        cContactFieldDescriptor = Contacts.GetContactFieldDescriptorByColumnName(HostFramework, sFieldName)
+                        cContactFieldDescriptor = Contacts.GetContactFieldDescriptorByColumnName(HostFramework, sCriteria)
                     End If
 
 
