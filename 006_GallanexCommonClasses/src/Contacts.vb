@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Data.SqlClient
 Imports System.IO
 Imports Act.Framework
@@ -59,10 +60,13 @@ Partial Public Class Contacts
                 Dim Lookup As ContactLookup = Nothing
                 Dim lstCriteria As Act.Framework.Lookups.Criteria()
                 Dim fs As FileStream = New FileStream(filename, FileMode.Open)
-                lstCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
-                ' The file is closed as soon as the criteria are loaded, so it is not held
-                ' open during the lookup.
-                fs.Close()
+                Try
+                    lstCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
+                Finally
+                    ' The file is closed as soon as the criteria are loaded, so it is not held
+                    ' open during the lookup.
+                    fs.Close()
+                End Try
                 Lookup = HostFramework.Lookups.LookupContactsReplace(lstCriteria, True, True)
                 Dim lstContacts As Act.Framework.Contacts.ContactList = Lookup.GetContacts(Nothing)
                 Return lstContacts.Count
@@ -147,7 +151,7 @@ Partial Public Class Contacts
             End Try
             Try
                 If HostFramework.Groups.GetGroupsByStaticContact(contact).Count Then
-                    dt = Gallanex.Common.Data.SQL.getSQLDataTable(HostFramework, EntityDataMode.Managed, "SELECT GROUPID, GROUPID FROM GROUP_CONTACT WHERE (CONTACTID = '" & contact.ID.ToString & "')", "GROUP")
+                    dt = Gallanex.Common.Data.SQL.getSQLDataTable(HostFramework, EntityDataMode.Managed, "SELECT GROUPID, CONTACTID FROM GROUP_CONTACT WHERE (CONTACTID = '" & contact.ID.ToString & "')", "GROUP")
                     ds.Tables.Add(dt)
                 End If
             Catch ex As Exception
@@ -245,6 +249,7 @@ Partial Public Class Contacts
             Else
                 Dim oOpportunity As Opportunity = Nothing
                 Dim row As DataRow
+                Dim createdOpportunities As New Dictionary(Of String, Opportunity)
                 For Each row In tbl.Rows
                     Dim bNeedToCreate As Boolean = False
                     oOpportunity = Nothing
@@ -253,10 +258,14 @@ Partial Public Class Contacts
                     ' one is created for the row.
                     oOpportunity = Opportunities.GetOpportunityByGuid(HostFramework, row.Item("OPPORTUNITYID"))
                     If oOpportunity Is Nothing Then
+                        createdOpportunities.TryGetValue(row.Item("OPPORTUNITYID").ToString, oOpportunity)
+                    End If
+                    If oOpportunity Is Nothing Then
                         bNeedToCreate = True
                         ' HostApplication is typed Object, so ActFramework is resolved
                         ' late-bound at run time.
                         oOpportunity = HostApplication.ActFramework.Opportunities.CreateEntity()
+                        createdOpportunities.Add(row.Item("OPPORTUNITYID").ToString, oOpportunity)
                     End If
                     ' Existing and new opportunities are both linked to the restored contact.
                     oOpportunity.UpdateContacts(New Guid() {cContact.ID}, Nothing)
@@ -271,14 +280,14 @@ Partial Public Class Contacts
                                         If FieldDescriptor.IsReadOnly Then
                                             ' Don't try to restore ReadOnly fields
                                         Else
-                                            FieldDescriptor.SetValue(cContact, tbl.Rows(0).Item(col))
+                                            FieldDescriptor.SetValue(oOpportunity, row.Item(col))
                                         End If
                                     Catch ex2 As Exception
                                         Dim strName As String = ""
                                     End Try
                                 End If
                             Next
-                            For Each FieldDescriptor As ContactFieldDescriptor In HostFramework.Products.GetFieldDescriptors
+                            For Each FieldDescriptor As Object In HostFramework.Products.GetFieldDescriptors
                                 If col.ColumnName = FieldDescriptor.Alias Or col.ColumnName = FieldDescriptor.DisplayName Then
                                     Try
                                         If FieldDescriptor.IsReadOnly Then
