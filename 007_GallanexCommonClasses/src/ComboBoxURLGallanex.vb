@@ -44,6 +44,7 @@ Public Class ComboBoxURLGallanex
     Private _flags As AutoCompleteFlags
     Private _mruKey As String
     Private _mruKeyHive As MRUKeyHive
+    Private _mruFilled As Boolean
 
 #End Region
 
@@ -209,7 +210,10 @@ Public Class ComboBoxURLGallanex
             UnManagedMethods.SHAutoComplete(info.hwndEdit, CType(CInt(_flags), IntPtr))
         End If
 
-        MRUFill()
+        If Not _mruFilled Then
+            MRUFill()
+            _mruFilled = True
+        End If
     End Sub
 
 #End Region

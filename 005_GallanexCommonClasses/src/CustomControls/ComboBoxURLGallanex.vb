@@ -27,6 +27,7 @@ Public Class ComboBoxURLGallanex
     End Property
 
     Private _mruKey As String = "Software\Microsoft\Internet Explorer\TypedURLs"
+    Private _mruFilled As Boolean = False
 
     ''' <summary>
     ''' The registry key name where the combo box maintains MRU list
@@ -179,7 +180,10 @@ Public Class ComboBoxURLGallanex
             UnManagedMethods.SHAutoComplete(cbInfo.hwndEdit, CType(CInt(_flags), IntPtr))
         End If
 
-        MRUFill()
+        If Not _mruFilled Then
+            MRUFill()
+            _mruFilled = True
+        End If
     End Sub
 
     ''' <summary>

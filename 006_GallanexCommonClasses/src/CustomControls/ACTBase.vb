@@ -68,6 +68,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If (Not _EntityBindingSource Is Nothing) Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, New System.EventHandler(AddressOf EntityChanged)
+                End If
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding means that assigning the same source twice still
@@ -311,6 +314,8 @@ Namespace CustomControls
             End Set
         End Property
 
+        Private _mruFilled As Boolean = False
+
         Private _mruKeyHive As MRUKeyHive = MRUKeyHive.CurrentUser
         ''' <summary>
         ''' The registry hive where the combo box maintains MRU list
@@ -430,7 +435,10 @@ Namespace CustomControls
                 ' handle itself.
                 UnManagedMethods.SHAutoComplete(info.hwndEdit, CType(CInt(_flags), IntPtr))
             End If
-            Me.MRUFill()
+            If Not _mruFilled Then
+                Me.MRUFill()
+                _mruFilled = True
+            End If
         End Sub
 
         ''' <summary>

@@ -12,6 +12,7 @@ Namespace CustomControls
 
       Private _mruKey As String = "Software\Microsoft\Internet Explorer\TypedURLs"
       Private _mruKeyHive As MRUKeyHive = MRUKeyHive.CurrentUser
+      Private _mruFilled As Boolean = False
 
       Private Function GetMRUKey(ByVal writable As Boolean) As RegistryKey
          ' An empty MRUKey turns off reading and writing the list.
@@ -151,7 +152,10 @@ Namespace CustomControls
             UnManagedMethods.SHAutoComplete(tCBInfo.hwndEdit, New IntPtr(CInt(_flags)))
 
          End If
-         MRUFill()
+         If Not _mruFilled Then
+            MRUFill()
+            _mruFilled = True
+         End If
       End Sub
       ''' <summary>
       ''' Lets the While condition assign the value and test it in one expression.
