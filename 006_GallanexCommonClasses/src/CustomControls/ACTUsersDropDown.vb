@@ -104,6 +104,9 @@ Public Class ACTUsersDropDown
         Set(ByVal value As BindingSource)
             ' Removing the handler before adding it means assigning the same source twice still
             ' leaves a single subscription.
+            If Not Me._EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged

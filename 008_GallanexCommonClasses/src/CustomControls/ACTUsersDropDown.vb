@@ -75,6 +75,9 @@ Public Class ACTUsersDropDown
             Return _EntityBindingSource
         End Get
         Set(value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
