@@ -159,6 +159,9 @@ Description("ACT! User invitation list ")> Public Class ACTUsersInvitationList
         End Get
         Set(ByVal value As BindingSource)
             ' Handle any listeners of THIS ActBindingSource current item changed event
+            If Not Me._EntityBindingSource Is Nothing Then
+                RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             Me._EntityBindingSource = value
             Try
 
@@ -197,7 +200,7 @@ Description("ACT! User invitation list ")> Public Class ACTUsersInvitationList
                     k += 1
                 End If
             Next
-            Dim guidAppointmentAttendees As System.Guid() = New System.Guid(k) {}
+            Dim guidAppointmentAttendees As System.Guid() = New System.Guid(k - 1) {}
             For r As Integer = 0 To Me.GridEx.RowCount - 1
                 If Me.GridEx.GetRow(r).DataRow.item("isSelected") = True Then
                     guidAppointmentAttendees(I) = CType(Me.GridEx.GetRow(r).DataRow.item("ID"), System.Guid)
@@ -377,12 +380,8 @@ Description("ACT! User invitation list ")> Public Class ACTUsersInvitationList
 
                 If Not Activity Is Nothing Then
                     usrAppointmentInvitationStatus.PopulateGrid(HostApplication, HostFramework, Activity, CBool(ShowAllUsers), CType(Me, usrAppointmentInvitationStatus))
-                End If
-
-
-                ' If both Activity and ActivityTemplate are set, PopulateGrid runs twice and the
-                ' template goes second.
-                If Not ActivityTemplate Is Nothing Then
+                ' If both Activity and ActivityTemplate are set, only the Activity fills the grid.
+                ElseIf Not ActivityTemplate Is Nothing Then
                     usrAppointmentInvitationStatus.PopulateGrid(HostApplication, HostFramework, ActivityTemplate, CBool(ShowAllUsers), CType(Me, usrAppointmentInvitationStatus))
                 End If
 

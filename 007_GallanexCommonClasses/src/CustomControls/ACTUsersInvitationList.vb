@@ -153,6 +153,9 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
                 Try
                     ' No handler is wired in the designer, so the control never reads ACT! data at
@@ -193,7 +196,7 @@ Namespace CustomControls
                         count2 += 1
                     End If
                 Next
-                Dim array(count2) As Guid
+                Dim array(count2 - 1) As Guid
                 For i As Integer = 0 To Me.GridEx.RowCount - 1
                     If Me.GridEx.GetRow(i).DataRow.Item("isSelected") = True Then
                         array(count) = Me.GridEx.GetRow(i).DataRow.Item("ID")

@@ -51,8 +51,7 @@ Namespace CustomControls
 
                 If Not Activity Is Nothing Then
                     usrAppointmentInvitationStatus.PopulateGrid(HostApplication, HostFramework, Activity, CBool(ShowAllUsers), CType(Me, usrAppointmentInvitationStatus))
-                End If
-                If Not ActivityTemplate Is Nothing Then
+                ElseIf Not ActivityTemplate Is Nothing Then
                     usrAppointmentInvitationStatus.PopulateGrid(HostApplication, HostFramework, ActivityTemplate, CBool(ShowAllUsers), CType(Me, usrAppointmentInvitationStatus))
                 End If
             Catch ex As Exception

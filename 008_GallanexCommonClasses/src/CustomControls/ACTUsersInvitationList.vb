@@ -135,6 +135,9 @@ Partial Public Class ACTUsersInvitationList
             Return _EntityBindingSource
         End Get
         Set(ByVal Value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = Value
             Try
                 ' At design time no handler is hooked, so the designer never runs RefreshUI.
@@ -180,7 +183,7 @@ Partial Public Class ACTUsersInvitationList
                 End If
             Next
 
-            ReDim IDList(countSelectedRows) '//create the array based on the selected row count
+            ReDim IDList(countSelectedRows - 1) '//create the array based on the selected row count
             For rowIndex = 0 To Me.GridEx.RowCount - 1
 
                 If Me.GridEx.GetRow(rowIndex).DataRow.item("isSelected") = True Then
