@@ -735,7 +735,7 @@ Public Class AttachedTo
         End Get
         Set(ByVal value As ActFramework)
             _HostFramework = value
-            ' Any failure while resolving preferences or descriptors is ignored. The descriptors
+            ' Any failure while resolving preferences or descriptors is logged. The descriptors
             ' keep their previous values, and RefreshUI shows an empty box for a missing
             ' descriptor.
             Try
@@ -793,6 +793,7 @@ Public Class AttachedTo
 
                 End If
             Catch ex As Exception
+                Gallanex.Common.Utilities.LogError.Write(ex, "AttachedTo:HostFramework")
             End Try
         End Set
     End Property
@@ -1106,6 +1107,9 @@ Public Class AttachedTo
                                                 btnNav.Enabled = False
                                             End If
                                         End If
+                                    Else
+                                        Me.Text = String.Empty
+                                        btnNav.Enabled = False
                                     End If
 
 
@@ -1164,10 +1168,9 @@ Public Class AttachedTo
                         Case "Group".ToUpper
                         Case "Company".ToUpper
                         Case "Opportunity".ToUpper
-                        ' Only the contact table writes back. The entire box text is stored in the
-                        ' bound field of every linked contact. For example, two linked contacts
-                        ' and the text "A, B" both receive "A, B". Each contact is saved, and the
-                        ' loaded views are refreshed once per contact.
+                        ' Only the contact table writes back, and only with one linked contact: the
+                        ' box text joins the values of all linked contacts. The contact is saved,
+                        ' and the loaded views are refreshed.
                         Case "Contact".ToUpper
                             If ACTContactFieldDescriptor IsNot Nothing Then
 
@@ -1178,7 +1181,7 @@ Public Class AttachedTo
                                                   , CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts _
                                                   , Multiline _
                                                   , ACTTableDisplay, ACTTableOrder)
-
+                                    If ContactFieldList.Count > 1 Then Exit Select
                                     For Each A As Act.Framework.Contacts.Contact In ContactFieldList
                                         ACTContactFieldDescriptor.SetValue(A, Me.Text)
                                         A.Update()

@@ -159,8 +159,8 @@ Namespace CustomControls
 
                         ' When ACTField is not a field of the chosen table, each table falls back
                         ' to its name field: "Company", "Contact", "Group Name" or "Opportunity
-                        ' Name". If ACTTable is Nothing, ToUpper throws, and the empty Catch
-                        ' leaves every descriptor unset.
+                        ' Name". If ACTTable is Nothing, ToUpper throws, and the Catch logs the
+                        ' error and leaves every descriptor unset.
                         Select Case ACTTable.ToUpper
                             Case "Company".ToUpper
                                 ACTCompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(ACTField, HostFramework)
@@ -196,7 +196,7 @@ Namespace CustomControls
 
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "AttachedTo:HostFramework")
                 End Try
 
             End Set
@@ -1265,8 +1265,8 @@ Namespace CustomControls
                                             ' A ParentEntityID that is not a GUID makes New Guid
                                             ' throw. The inner Catch then clears the text.
                                             aRecord = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(parentID), EntityManagerParent)
-                                            ' If no parent record is found for the GUID, Text and
-                                            ' the navigation button keep their previous state.
+                                            ' If no parent record is found for the GUID, Text is
+                                            ' cleared and the navigation button is disabled.
                                             If aRecord IsNot Nothing Then
                                                 If ACTCustomFieldDescriptor IsNot Nothing Then
                                                     If ACTCustomFieldDescriptor.GetValue(aRecord) IsNot Nothing Then
@@ -1278,6 +1278,9 @@ Namespace CustomControls
                                                     End If
 
                                                 End If
+                                            Else
+                                                Me.Text = String.Empty
+                                                btnNav.Enabled = False
                                             End If
                                         End If
 
@@ -1314,7 +1317,8 @@ Namespace CustomControls
 #End Region
         ''' <summary>
         ''' Edits are written back only when AllowUpdate is True, and only for the Contact table.
-        ''' Every attached contact receives the whole Text in the chosen field and is saved at once.
+        ''' With exactly one attached contact, it receives the whole Text in the chosen field and is
+        ''' saved at once.
         ''' The group, company, opportunity and custom branches do nothing. e.Cancel is never set,
         ''' so a failed write does not keep focus here.
         ''' </summary>
@@ -1338,14 +1342,12 @@ Namespace CustomControls
                                 If ACTContactFieldDescriptor IsNot Nothing Then
 
                                     If CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts() IsNot Nothing Then
-                                        ' The contacts are taken in the same order as the display,
-                                        ' so each contact is written in the order it appears.
+                                        ' The text is written back only where one contact is attached.
                                         Dim newContactList As ContactList = CustomSubEntity.ContactsListAttachedREOrder(HostFramework, CType(EntityBindingSource.Current, CustomSubEntityGallanex).GetContacts(), Multiline, ACTTableDisplay, ACTTableOrder)
+                                        If newContactList.Count > 1 Then Exit Select
                                         For Each contactItem As Act.Framework.Contacts.Contact In newContactList
                                             ACTContactFieldDescriptor.SetValue(contactItem, Text)
                                             contactItem.Update()
-                                            ' The loaded views are refreshed after each contact is
-                                            ' saved, once per contact.
                                             HostApplication.RefreshLoadedViews()
                                         Next
                                     End If

@@ -78,7 +78,7 @@ Public Class AttachedTo
 
             Try
                 ' The preferences come from the user's Documents folder and the workgroup path.
-                ' Any failure here is swallowed, so entity labels not yet read keep their
+                ' Any failure here is logged, and entity labels not yet read keep their
                 ' defaults, such as "Contact". PreferencesNetwork then stays Nothing.
                 PreferencesNetwork = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Gallanex Impact V4\\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString())
 
@@ -111,7 +111,7 @@ Public Class AttachedTo
                 End Select
 
             Catch ex As Exception
-
+                Call LogError.Write(ex, "AttachedTo:HostFramework")
             End Try
         End Set
     End Property

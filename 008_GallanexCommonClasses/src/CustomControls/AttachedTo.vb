@@ -70,7 +70,7 @@ Namespace CustomControls
                 Try
                     ' _HostFramework is assigned before this block because EntityManagerParent,
                     ' read further down, only resolves a manager once HostFramework is set. Any
-                    ' exception in this block is swallowed. The entity labels then keep their
+                    ' exception in this block is logged. The entity labels then keep their
                     ' built-in defaults and the field descriptors keep their earlier values.
                     PreferencesNetwork = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\\Gallanex Impact V5\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString, HostFramework.CurrentDatabase)
 
@@ -114,6 +114,7 @@ Namespace CustomControls
                             End If
                     End Select
                 Catch ex As Exception
+                    LogError.Write(ex, "AttachedTo:HostFramework")
                 End Try
 
             End Set
@@ -1185,6 +1186,8 @@ Namespace CustomControls
                                             Text = String.Empty
                                         End If
                                     End If
+                                Else
+                                    Text = String.Empty
                                 End If
                             Else
                                 Text = String.Empty
