@@ -204,7 +204,7 @@ Namespace CustomControls
         <
       System.ComponentModel.Browsable(True) _
   , System.ComponentModel.Category("Custom") _
-  , System.ComponentModel.DefaultValue(True) _
+  , System.ComponentModel.DefaultValue(False) _
   , System.ComponentModel.Description("Show/Hide the [Color] buttons") _
    > Public Property ShowColorButton() As Boolean
             Get
@@ -433,6 +433,8 @@ Namespace CustomControls
 
                 LogError.Write(ex, "AttachedToActivity:New")
             End Try
+            ' The shared Open handler, added back at each close, is let go with the control.
+            AddHandler Me.Disposed, Sub() RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
         End Sub
         ''' <summary>
@@ -482,8 +484,9 @@ Namespace CustomControls
 
             ' The host form closing means this control closes with it, so the subscriptions that
             ' Removehandlers handles are dropped here rather than left on the framework's activity
-            ' events.
+            ' events. The Open handler is added back, so a reopened form re-subscribes.
             If Me.ParentForm Is sender Then Removehandlers()
+            If Me.ParentForm Is sender Then AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
             ' FormOpen is cleared only when the closing edit form manages the same entity as this
             ' control. Names compare upper-cased, so "Project" and "PROJECT" match.
             If TypeOf Me.ParentForm Is frmSubEntityItemEditGallanex Then
@@ -714,6 +717,7 @@ Namespace CustomControls
             End Get
             Set(ByVal Value As BindingSource)
 
+                If _EntityBindingSource IsNot Nothing Then Removehandlers()
                 _EntityBindingSource = Value
                 ' A non-null source subscribes every handler, including the record-change one,
                 ' through Addhandlers.
@@ -983,6 +987,7 @@ Public Property EntityBitMap() As System.Drawing.Bitmap
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 End If
                 RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf frmSubEntityItemEditGallanexClose
+                RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
                 If Me.HostFramework Is Nothing = False Then
                     ' Mirrors the logon check in Addhandlers, so removal is only attempted on a

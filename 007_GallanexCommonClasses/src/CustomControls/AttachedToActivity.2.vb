@@ -69,6 +69,8 @@ Partial Public Class AttachedToActivity
             ' Logged and swallowed, so the control is still created if styling fails.
             LogError.Write(ex, "AttachedToActivity:New")
         End Try
+        ' The shared Open handler, added back at each close, is let go with the control.
+        AddHandler Me.Disposed, Sub() RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf Me.frmSubEntityItemEditGallanexOpen
 
     End Sub
 

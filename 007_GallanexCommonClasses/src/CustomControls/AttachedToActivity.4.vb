@@ -115,6 +115,7 @@ Partial Public Class AttachedToActivity
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then Removehandlers()
             _EntityBindingSource = value
             If value Is Nothing = False Then
                 ' A new binding source also re-subscribes every Act activity event and the window

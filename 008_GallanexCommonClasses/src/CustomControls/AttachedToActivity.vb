@@ -216,7 +216,7 @@ Namespace CustomControls
         Private _ShowColorButton As Boolean = False
 
         <Category("Custom"), _
-        DefaultValue(True), _
+        DefaultValue(False), _
         System.ComponentModel.Description("Show/Hide the [Color] buttons"), _
          Browsable(True)> _
         Public Property ShowColorButton() As Boolean
@@ -431,6 +431,8 @@ Namespace CustomControls
             Catch ex As Exception
                 LogError.Write(ex, "AttachedToActivity:New")
             End Try
+            ' The shared Open handler, added back at each close, is let go with the control.
+            AddHandler Me.Disposed, Sub() RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
         End Sub
 
@@ -486,6 +488,7 @@ Namespace CustomControls
         Private Sub frmSubEntityItemEditGallanexClose(ByVal sender As Object, ByVal e As EventArgs)
 
             Removehandlers()
+            AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
             ' Make sure this control is on the entity open
             If TypeOf Me.ParentForm Is frmSubEntityItemEditGallanex Then
@@ -742,6 +745,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource Is Nothing = False Then Removehandlers()
                 _EntityBindingSource = value
                 If value Is Nothing = False Then
                     ' Add handles.
@@ -1272,9 +1276,10 @@ Namespace CustomControls
                 ' Activity Add
                 RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
 
-                ' Only the Close handler is removed. The Open subscription stays, so a reopened
-                ' form can restore the other handlers through frmSubEntityItemEditGallanexOpen.
+                ' The Open subscription is added back on close, so a reopened form can restore the
+                ' other handlers through frmSubEntityItemEditGallanexOpen.
                 RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf frmSubEntityItemEditGallanexClose
+                RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
                 If HostFramework Is Nothing = False Then
                     If HostFramework.IsLoggedOn = True Then
