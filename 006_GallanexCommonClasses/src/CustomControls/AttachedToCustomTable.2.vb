@@ -654,8 +654,10 @@ Namespace CustomControls
           wzcf = New wzdSelectCustomField(HostFramework, Preferences, tname, Act.Framework.Database.FieldDataType.Image, sFieldName)
           If wzcf.ShowDialog(CType(HostApplication, Form)) = System.Windows.Forms.DialogResult.OK Then
             sFieldName = wzcf.GetFieldName
+            wzcf.Dispose()
             PreferencesNetwork.SetValue(Me.EntityManager.ManagedEntity.Name & ".AddNewBatchPhoto.FieldName", sFieldName)
           Else
+            wzcf.Dispose()
             Return
           End If
         End If
