@@ -245,7 +245,8 @@ Namespace CustomControls
 					Dim msg As String = String.Empty
 					msg = "Error: the ACT! SQL server did not understand your current date format."
 					msg += vbCr + vbCr + "Message: " + vbCr & ex.Message
-					msg += vbCr + vbCr + "Do you want to set it a a generic date time format?"
+					LogError.Write(ex, "LogErrorRefreshData")
+					MessageBox.Show(msg, ex.Source, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 				ElseIf ex.Message.Contains("Undefined column name") And _
 															System.IO.File.Exists(Application.StartupPath + "\Plugins\Gallanex Computing\DBFixes\DBFixer_1600_OLEDB2_Trigger.exe") And _
 															FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileMajorPart = 16 And _
