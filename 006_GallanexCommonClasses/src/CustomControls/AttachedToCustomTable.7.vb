@@ -38,7 +38,11 @@ Namespace CustomControls
                             ' GROUP BY must name the same key columns the SELECT branches produce.
                             ' Keep these two branches in step with the SELECT text below. For
                             ' EntityName "Order Line" the key is [ORDER LINE].[ORDERLINEID].
-                            sSQL = "GROUP BY [" & EntityName.ToUpper() & "].[" & EntityName.Replace(" ", "").ToUpper() & "ID], [" & EntityName.ToUpper() & "].[CREATE_DATE] , [" & EntityName.ToUpper() & "].[EDIT_DATE] "
+                            If EntityName = "PRODUCT_SERVICE" Then
+                                sSQL = "GROUP BY [OPPORTUNITY].[OPPORTUNITYID], [PRODUCT_SERVICE].[PRODUCTSERVICEID], [" & EntityName.ToUpper() & "].[CREATE_DATE] , [" & EntityName.ToUpper() & "].[EDIT_DATE] "
+                            Else
+                                sSQL = "GROUP BY [" & EntityName.ToUpper() & "].[" & EntityName.Replace(" ", "").ToUpper() & "ID], [" & EntityName.ToUpper() & "].[CREATE_DATE] , [" & EntityName.ToUpper() & "].[EDIT_DATE] "
+                            End If
                         Else
                             sSQL = "GROUP BY [" & EntityName.ToUpper() & "].[" & EntityName.Replace(" ", "").ToUpper() & "ID] , [" & EntityName.ToUpper() & "].[ParentEntityID], [" & EntityName.ToUpper() & "].[ParentEntityName], [" & EntityName.ToUpper() & "].[CREATE_DATE] , [" & EntityName.ToUpper() & "].[EDIT_DATE] "
                         End If
