@@ -366,7 +366,7 @@ Namespace CustomControls
                                 ' "CONTACT COMPANY" opens the company of the first attached
                                 ' contact. If that company is not found, it falls back to the
                                 ' attached contacts.
-                                Dim Item = Companies.GetCompanyByGuid(HostFramework, CType(ContactList(0), Contact).CompanyID)
+                                Dim Item = If(ContactList.Count > 0, Companies.GetCompanyByGuid(HostFramework, CType(ContactList(0), Contact).CompanyID), Nothing)
                                 If Item IsNot Nothing Then
                                     ACTAPPFunctions.ShowCompany(HostApplication, Item)
                                 Else

@@ -131,7 +131,7 @@ Namespace CustomControls
                             Dim entityContacts As ContactList = entity.GetContacts(Nothing)
 
                             If e.Column.DataMember.ToString.ToUpper.StartsWith("CONTACT COMPANY") Then
-                                Dim contactCompany As Company = Companies.GetCompanyByGuid(HostFramework, entityContacts.Item(0).CompanyID)
+                                Dim contactCompany As Company = If(entityContacts.Count > 0, Companies.GetCompanyByGuid(HostFramework, entityContacts.Item(0).CompanyID), Nothing)
                                 If Not contactCompany Is Nothing Then
                                     ACTAPPFunctions.ShowCompany(HostApplication, contactCompany)
                                 Else
