@@ -163,8 +163,9 @@ Partial Public Class AttachedToCustomTable
             End If
             Dim de As New CustomEntityItemEventArgs("", "", ChildEntityManager.ManagedEntity.Name, ChildEntityManager, EntityBindingSource, GridEX_CustomTables, PreferencesEntity)
             ' The sender is Nothing and the item and parent arguments are empty strings, because
-            ' nothing exists yet. The Cancel flag is not read after this event.
+            ' nothing exists yet. A handler can set Cancel to stop creation.
             RaiseEvent EventBeforeNew(Nothing, de)
+            If de.Cancel Then Exit Function
             Dim Custom As CustomSubEntityGallanex = Nothing
             ' This fixed tick value is only a baseline: EventAfterSave fires when the new item's
             ' LastModified differs from it, so an item that was never saved does not raise it.
@@ -196,13 +197,12 @@ Partial Public Class AttachedToCustomTable
             ' Nothing.
             RaiseEvent EventAfterEdit(Custom, de)
             If Custom IsNot Nothing Then
+                If Not ShowPopupForm Then Custom.Update()
                 If mDate <> Custom.LastModified Then RaiseEvent EventAfterSave(Custom, de)
                 ' With the popup form, only the list is refreshed. Without it, the item is saved
-                ' here with Update.
+                ' above with Update.
                 If ShowPopupForm Then
                     RefreshUI(EntityBindingSource)
-                Else
-                    Custom.Update()
                 End If
                 Return Custom
             End If

@@ -161,6 +161,7 @@ Partial Public Class AttachedToCustomTable
             Dim mCustomEntityItemEventArgs As New CustomEntityItemEventArgs(Nothing, Nothing, EntityName, EntityManager, EntityBindingSource, GridEX_CustomTables, PreferencesEntity)
 
             RaiseEvent EventBeforeNew(Nothing, mCustomEntityItemEventArgs)
+            If mCustomEntityItemEventArgs.Cancel Then Exit Sub
 
             Dim mCustomSubEntity As CustomSubEntityGallanex = Nothing
 

@@ -295,6 +295,7 @@ Namespace CustomControls
                 ' Raised before the child record exists, with empty strings and no sender.
                 Dim args As New CustomEntityItemEventArgs("", "", ChildEntityManager.ManagedEntity.Name, ChildEntityManager, EntityBindingSource, Me.GridEX_CustomTables, Me.PreferencesEntity)
                 RaiseEvent EventBeforeNew(Nothing, args)
+                If args.Cancel Then Exit Sub
 
                 'do custom stuff...
                 Dim CustomTableEntity As CustomSubEntityGallanex = Nothing
