@@ -89,6 +89,19 @@ Partial Public Class AttachedToCustomTable
 #End Region
 
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As System.Drawing.Icon
+        Dim hIcon As IntPtr = bmp.GetHicon
+        Try
+            Return CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
+        Finally
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Try
+    End Function
+
     Friend Function LoadSettings() As Boolean
         Try
             Me.UiCommandBarAttach.Visible = Me.ShowToolbar
@@ -119,25 +132,27 @@ Partial Public Class AttachedToCustomTable
                 If File.Exists(TestBMPstr) Then
                     Dim bmp As Bitmap = Nothing
                     Using fs = New FileStream(TestBMPstr, FileMode.Open)
-                        bmp = Image.FromStream(fs)
+                        Using img = Image.FromStream(fs)
+                            bmp = New Bitmap(img)
+                        End Using
                     End Using
 
                     Me.mnuEntity.Image = bmp
-                    Me.mnuEntity.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                    Me.mnuEntity.Icon = IconFromBitmap(bmp)
 
                     Me.mnuEntityNew.Image = bmp
-                    Me.mnuEntityNew.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                    Me.mnuEntityNew.Icon = IconFromBitmap(bmp)
                     Me.mnuEntityNew1.Image = bmp
-                    Me.mnuEntityNew1.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                    Me.mnuEntityNew1.Icon = IconFromBitmap(bmp)
                     Me.mnuEntityNew2.Image = bmp
-                    Me.mnuEntityNew2.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                    Me.mnuEntityNew2.Icon = IconFromBitmap(bmp)
                     Me.mnuEntityNew3.Image = bmp
-                    Me.mnuEntityNew3.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                    Me.mnuEntityNew3.Icon = IconFromBitmap(bmp)
                 End If
             End If
 
         Catch ex As Exception
-            LogError.Write(ex, "AttachedToCustom:LoadPreferences: " & Me.ChildEntityManager.ManagedEntity.Name)
+            LogError.Write(ex, "AttachedToCustom:LoadPreferences: " & If(Me.ChildEntityManager Is Nothing, "", Me.ChildEntityManager.ManagedEntity.Name))
         End Try
 
         ' This returns False on every path, success included, so the result does not report
@@ -169,19 +184,19 @@ Partial Public Class AttachedToCustomTable
 
 
     Friend Function LoadPreferences() As Boolean
+        Dim CurrentName As String = Me.Name
         Try
 
             ' The wizard receives this control while Name holds "ShowToolbar" or "HideToolbar",
             ' which carries the current toolbar state to it. The real name is put back on both the
             ' OK and the cancel branch.
-            Dim CurrentName As String = Me.Name
             If Me._ShowToolbar = True Then
                 Me.Name = "ShowToolbar"
             Else
                 Me.Name = "HideToolbar"
             End If
 
-            Dim oFrm As New wzdComponentPosition(Me.HostFramework, Me)
+            Using oFrm As New wzdComponentPosition(Me.HostFramework, Me)
             ' Docking, the toolbar flag and the menu captions change only when the wizard returns
             ' OK. On cancel the method returns False and changes nothing.
             If oFrm.ShowDialog = DialogResult.OK Then
@@ -193,11 +208,13 @@ Partial Public Class AttachedToCustomTable
                 Me.Name = CurrentName
                 Return False
             End If
+            End Using
 
             Return True
 
 
         Catch ex As Exception
+            Me.Name = CurrentName
             LogError.Write(ex, "AttachToCustomTable:LoadPreferences")
         End Try
         Return False
@@ -401,8 +418,10 @@ Partial Public Class AttachedToCustomTable
         End Get
         Set(ByVal value As BindingSource)
 
+            Dim oldSource As BindingSource = Me._EntityBindingSource
             Me._EntityBindingSource = value
             If Not value Is Nothing Then
+                If Not oldSource Is Nothing Then RemoveHandler oldSource.CurrentItemChanged, AddressOf Me.EntityChanged
                 ' Removing before adding keeps a single subscription on this control when the same
                 ' binding source is assigned more than once; the two form events are shared, so
                 ' they are wired through the form type and not through an instance.
@@ -415,8 +434,8 @@ Partial Public Class AttachedToCustomTable
                 AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf Me.frmSubEntityItemEditGallanexOpen
 
             Else
-                If Not Me._EntityBindingSource Is Nothing Then
-                    RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
+                If Not oldSource Is Nothing Then
+                    RemoveHandler oldSource.CurrentItemChanged, AddressOf Me.EntityChanged
                     RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf Me.frmSubEntityItemEditGallanexClose
                     RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf Me.frmSubEntityItemEditGallanexOpen
 

@@ -404,25 +404,40 @@ Partial Public Class AttachedToCustomTable
 
                 Using fs As New FileStream(ImageFileName, FileMode.Open)
                     ''load the selected file into a bitmap
-                    icoBmp = DirectCast(Bitmap.FromStream(fs), Bitmap)
+                    Using img = Bitmap.FromStream(fs)
+                        icoBmp = New Bitmap(img)
+                    End Using
                 End Using
 
                 mnuEntity.Image = icoBmp
-                mnuEntity.Icon = System.Drawing.Icon.FromHandle(icoBmp.GetHicon)
+                mnuEntity.Icon = IconFromBitmap(icoBmp)
                 mnuEntityNew.Image = icoBmp
-                mnuEntityNew.Icon = System.Drawing.Icon.FromHandle(icoBmp.GetHicon)
+                mnuEntityNew.Icon = IconFromBitmap(icoBmp)
                 mnuEntityNew1.Image = icoBmp
-                mnuEntityNew1.Icon = System.Drawing.Icon.FromHandle(icoBmp.GetHicon)
+                mnuEntityNew1.Icon = IconFromBitmap(icoBmp)
                 mnuEntityNew2.Image = icoBmp
-                mnuEntityNew2.Icon = System.Drawing.Icon.FromHandle(icoBmp.GetHicon)
+                mnuEntityNew2.Icon = IconFromBitmap(icoBmp)
                 mnuEntityNew3.Image = icoBmp
-                mnuEntityNew3.Icon = System.Drawing.Icon.FromHandle(icoBmp.GetHicon)
+                mnuEntityNew3.Icon = IconFromBitmap(icoBmp)
             End If
         Catch ex As Exception
-            LogError.Write(ex, "AttachedToCustom:LoadPreferences: " & ChildEntityManager.ManagedEntity.Name)
+            LogError.Write(ex, "AttachedToCustom:LoadPreferences: " & If(ChildEntityManager Is Nothing, "", ChildEntityManager.ManagedEntity.Name))
         End Try
 
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As System.Drawing.Icon
+        Dim hIcon As IntPtr = bmp.GetHicon
+        Try
+            Return CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
+        Finally
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Try
+    End Function
 
     Private Sub RefreshColors(ByVal ColorFilename As String)
         Try

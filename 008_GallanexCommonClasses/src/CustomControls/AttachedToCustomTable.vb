@@ -259,8 +259,10 @@ Partial Public Class AttachedToCustomTable
             Return _EntityBindingSource
         End Get
         Set(ByVal value As System.Windows.Forms.BindingSource)
+            Dim oldSource As System.Windows.Forms.BindingSource = _EntityBindingSource
             _EntityBindingSource = value
             If Not value Is Nothing Then
+                If Not oldSource Is Nothing Then RemoveHandler oldSource.CurrentItemChanged, AddressOf EntityChanged
                 ' Removing before adding keeps exactly one subscription per handler when the same
                 ' binding source is assigned again. RemoveHandler on a handler that is not
                 ' attached does nothing. By this point the field already holds the new source, so
@@ -272,8 +274,8 @@ Partial Public Class AttachedToCustomTable
                 AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf frmSubEntityItemEditGallanexClose
                 AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
             Else
-                If Not _EntityBindingSource Is Nothing Then
-                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                If Not oldSource Is Nothing Then
+                    RemoveHandler oldSource.CurrentItemChanged, AddressOf EntityChanged
                     RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf frmSubEntityItemEditGallanexClose
                     RemoveHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
                 End If
