@@ -70,11 +70,11 @@ Namespace CustomControls
                     Case 16
                         Return HyperLinkEdit1.Text.ToString
                     Case 2
-                        Return TextEdit1.Text.ToString
+                        Return ReadTextFieldValue()
                     Case 3
-                        Return TextEdit1.Text.ToString
+                        Return ReadTextFieldValue()
                     Case 5
-                        Return TextEdit1.Text.ToString
+                        Return TextBox1.Text.ToString
                     Case 17
                         If UsePhoneHyperLink Then
                             Return HyperLinkEdit1.Text.ToString
@@ -87,7 +87,7 @@ Namespace CustomControls
                     Case 102
                         Exit Select
                     Case 4
-                        Return TextEdit1.Text.ToString
+                        Return ReadTextFieldValue()
                     Case 6
                         Return HyperLinkEdit1.Text.ToString
                     Case 0
@@ -100,9 +100,16 @@ Namespace CustomControls
                 Return Nothing
             End Get
             Set(value As String)
-                TextEdit1.Text = String.Empty
+                RefreshText(value)
             End Set
         End Property
+
+        Private Function ReadTextFieldValue() As String
+            If isMultiSelect Then Return CheckedComboBoxEdit1.Text
+            If MultiLine Then Return TextBox1.Text
+            If hasPickList Then Return CStr(LookUpEdit1.EditValue)
+            Return TextEdit1.Text
+        End Function
 
         <Category("Appearance")>
         Public Property MultiLine As Boolean
@@ -814,9 +821,13 @@ Namespace CustomControls
                         End If
                         pickListEditor = New frmPickListEditor(CommonPlugin.ACTFM, pickLists, String.Empty, False)
                         ' The list is reloaded only when the editor closes with OK.
-                        If pickListEditor.ShowDialog(HostApplication) = DialogResult.OK Then
-                            PopulatePickList()
-                        End If
+                        Try
+                            If pickListEditor.ShowDialog(HostApplication) = DialogResult.OK Then
+                                PopulatePickList()
+                            End If
+                        Finally
+                            pickListEditor.Dispose()
+                        End Try
 
                     End If
                 Else
