@@ -109,9 +109,9 @@ Partial Public Class BaseControl
                                                         Else
                                                             If Activity IsNot Nothing Then DBFieldDescriptorDescription.SetValue(Activity, asv)
                                                         End If
+                                                    Else
+                                                        DBFieldDescriptorDescription.SetValue(EntityBindingSource.Current, asv)
                                                     End If
-                                                Else
-                                                    DBFieldDescriptorDescription.SetValue(EntityBindingSource.Current, asv)
 
                                                 End If
 
@@ -214,9 +214,9 @@ Partial Public Class BaseControl
                 Case CType(9, Act.Framework.Database.FieldDataType)
                     If ShowAsPercentage Then
                         ' The culture's percent symbol is stripped and the rest is divided by 100,
-                        ' so "25%" is stored as 0.25. A lone "." counts as 0. Text that is still
+                        ' so "25%" is stored as 0.25. A lone "." or nothing left counts as 0. Text that is still
                         ' not numeric throws, and nothing is written.
-                        If TextEdit1.Text.Replace(Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.PercentSymbol, "") = "." Then
+                        If TextEdit1.Text.Replace(Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.PercentSymbol, "") = "." OrElse TextEdit1.Text.Replace(Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.PercentSymbol, "") = "" Then
                             setv = 0D
                         Else
                             setv = Convert.ToDecimal(TextEdit1.Text.Replace(Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.PercentSymbol, "") / 100)
