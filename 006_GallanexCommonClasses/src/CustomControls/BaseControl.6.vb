@@ -51,7 +51,7 @@ Namespace CustomControls
                 End If
 
                 ' Handlers are detached before any RefreshText call and reattached at the end of
-                ' the Select. An exception skips the reattach and is only logged.
+                ' the Select. An exception is logged and the handlers are reattached in the Catch.
                 RemoveHandlers()
                 ' This exit comes after RemoveHandlers, so with no field descriptor the handlers
                 ' stay detached until a later call reaches Addhandlers.
@@ -274,6 +274,7 @@ Namespace CustomControls
                 Addhandlers()
             Catch ex As Exception
                 LogError.Write(ex, "BaseControl:GetValue")
+                Addhandlers()
             End Try
         End Sub
 
@@ -309,12 +310,12 @@ Namespace CustomControls
                 If EntityBindingSource Is Nothing Then
                     Return ""
                 End If
-                ' With no current item, only an activity with a template yields a value, namely
-                ' its companies. Every other table type returns an empty string.
+                ' With no current item, only a company lookup for an activity with a template
+                ' yields a value, namely its companies. Every other table type returns an empty string.
                 If EntityBindingSource.Current Is Nothing Then
 
                     If TableType = ACTData.ACTTableName.TBL_ACTIVITY Then
-                        If ActivityTemplate IsNot Nothing Then
+                        If ActivityTemplate IsNot Nothing AndAlso tableName = ACTData.ACTTableName.TBL_COMPANY Then
                             Dim Ccompanies As CompanyList
                             Ccompanies = ActivityTemplate.GetCompanies
                             If Ccompanies IsNot Nothing Then
@@ -513,8 +514,9 @@ Namespace CustomControls
 
                             End Select
                         Catch ex As Exception
-                            ' A failure while reading linked records yields an empty string. Only
-                            ' failures outside this block reach the log below.
+                            ' A failure while reading linked records is logged and yields an empty
+                            ' string.
+                            LogError.Write(ex, "AttachedTo:GetValueParent")
                             Return String.Empty
                         End Try
                     Else
