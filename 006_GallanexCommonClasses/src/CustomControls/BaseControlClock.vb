@@ -228,7 +228,7 @@ Partial Public Class BaseControlClock
 
     Public Property ClockDisplayType As DisplayType
         Get
-            Return DisplayType.ContactLocal
+            Return _clockDisplayType
         End Get
         Set(value As DisplayType)
             _clockDisplayType = value
@@ -557,6 +557,7 @@ Partial Public Class BaseControlClock
     Private RefreshContacEventHandler As Act.Framework.MutableEntities.MutableEntity.UpdatedEventHandler = AddressOf RefreshUI
     Private RefreshListDetailsEventHandler As EventHandler = AddressOf RefreshUI
     Private VisibleEventHandler As EventHandler = AddressOf UpdateUI
+    Private _updatedContact As Act.Framework.Contacts.Contact
 
     Private _activity As Act.Framework.Activities.Activity
 
@@ -920,7 +921,7 @@ Partial Public Class BaseControlClock
                 If Me.Enabled = False Then
                     Return (_fontFocusColor)
                 Else
-                    Return (_fontUnFocus)
+                    Return (_fontFocusColor)
                 End If
             End If
 
@@ -1604,8 +1605,9 @@ Partial Public Class BaseControlClock
                     If TableTypeParent = ACTData.ACTTableName.TBL_CONTACT Then
 
                         ' Subscribes to the contact that is current at this moment. RemoveHandlers
-                        ' detaches from whichever contact is current when it runs.
-                        AddHandler HostApplication.ApplicationState.CurrentContact.Updated, RefreshContacEventHandler
+                        ' detaches from that same contact.
+                        _updatedContact = HostApplication.ApplicationState.CurrentContact
+                        AddHandler _updatedContact.Updated, RefreshContacEventHandler
 
                     End If
 
@@ -1651,8 +1653,9 @@ Partial Public Class BaseControlClock
 
             ' RemoveHandler on the event of a Nothing contact would throw into the Catch and skip
             ' every removal after it.
-            If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
-                RemoveHandler HostApplication.ApplicationState.CurrentContact.Updated, RefreshContacEventHandler
+            If _updatedContact IsNot Nothing Then
+                RemoveHandler _updatedContact.Updated, RefreshContacEventHandler
+                _updatedContact = Nothing
             End If
             RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
             RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
@@ -1806,6 +1809,7 @@ Partial Public Class BaseControlClock
         Dim solidBrush As New SolidBrush(BackGroundColor)
         Dim rectangle As New Rectangle(0, 0, Me.Width, Me.Height)
         e.Graphics.FillRectangle(solidBrush, rectangle)
+        solidBrush.Dispose()
 
         Dim pen As New System.Drawing.Pen(BorderColor, BorderSize)
 
@@ -1858,6 +1862,7 @@ Partial Public Class BaseControlClock
         ElseIf Me.ImpactBorderStyle = ImpactBorderStyle.Indicator Then
 
             ' Indicator draws no border at all.
+            pen.Dispose()
             Exit Sub
 
         ElseIf Me.ImpactBorderStyle = ImpactBorderStyle.Rounded Then
@@ -1867,6 +1872,7 @@ Partial Public Class BaseControlClock
             Dim p As Pen = New Pen(Me.Parent.BackColor, 2)
 
             e.Graphics.DrawRectangle(p, 0, 0, Me.Width - 0.5F, Me.Height - 0.5F)
+            p.Dispose()
 
             Dim rc As Rectangle = Me.ClientRectangle
 
@@ -1893,7 +1899,9 @@ Partial Public Class BaseControlClock
                     e.Graphics.SmoothingMode = SmoothingMode.HighQuality
                     e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
-                    e.Graphics.DrawPath(New Pen(b, Me.BorderSize), path)
+                    Using pathPen As New Pen(b, Me.BorderSize)
+                        e.Graphics.DrawPath(pathPen, path)
+                    End Using
                 End Using
 
             End Using
@@ -1924,6 +1932,7 @@ Partial Public Class BaseControlClock
             e.Graphics.DrawRectangle(pen, 0, 0, Me.Width - 0.5F, Me.Height - 0.5F)
 
         End If
+        pen.Dispose()
 
 
     End Sub

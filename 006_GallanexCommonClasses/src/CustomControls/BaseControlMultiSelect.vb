@@ -611,12 +611,12 @@ Partial Public Class BaseControlMultiSelect
     Public Property FontColor() As Color
         Get
             If Me.DesignMode Then Return _fontUnFocus
-            ' The stored colour is returned only while the control is disabled; in the designer
-            ' and when enabled, the unfocused colour is used.
+            ' The stored colour is returned outside the designer; in the designer the unfocused
+            ' colour is used.
             If Me.Enabled = False Then
                 Return _fontFocusColor
             Else
-                Return _fontUnFocus
+                Return _fontFocusColor
             End If
         End Get
         Set(ByVal value As Color)
