@@ -1249,8 +1249,7 @@ Partial Public Class BaseControlClock
 
             ' Handlers are detached for the refresh and reattached at the end, and Addhandlers
             ' also starts with RemoveHandlers, so repeated refreshes never stack subscriptions. If
-            ' anything throws, the Catch logs it and the handlers, Timer1's included, stay
-            ' detached until Addhandlers runs again.
+            ' anything throws, the Catch logs it and reattaches the handlers, Timer1's included.
             RemoveHandlers()
 
             If ClockDisplayType = DisplayType.ContactLocal Then
@@ -1394,6 +1393,7 @@ Partial Public Class BaseControlClock
 
         Catch ex As Exception
             Utilities.LogError.Write(ex, "BaseControl:GetValue")
+            Addhandlers()
         End Try
     End Sub
     Private Function GetValueParent(ByVal tableName As ACTData.ACTTableName) As String

@@ -123,7 +123,7 @@ Partial Public Class BaseControlMultiSelect
         Try
             ' Design-time only: shows the bound field name at (5,5) over the list, since the list
             ' has no items in the designer.
-            lblActField = New Label()
+            If lblActField Is Nothing Then lblActField = New Label()
             lblActField.Text = Fieldname
             lblActField.BackColor = System.Drawing.Color.White
             lblActField.Font = New System.Drawing.Font("Tahoma", 10.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -951,6 +951,7 @@ Partial Public Class BaseControlMultiSelect
             Addhandlers()
         Catch ex As Exception
             LogError.Write(ex, "BaseControl:GetValue")
+            Addhandlers()
         End Try
     End Sub
 
@@ -1135,14 +1136,15 @@ Partial Public Class BaseControlMultiSelect
     Private Sub CheckedListBoxControl1_DrawItem(sender As Object, e As DevExpress.XtraEditors.ListBoxDrawItemEventArgs) Handles CheckedListBox1.DrawItem
         ' Checked rows are drawn with SelectedColor as their background; other rows keep the
         ' skin's colours.
-        If e.State = DrawItemState.Checked Then
+        If CheckedListBox1.GetItemChecked(e.Index) Then
             e.Appearance.BackColor = SelectedColor
         End If
     End Sub
     ''' <summary>
-    ''' All items are unticked first, then each item whose text occurs anywhere in the value is
-    ''' ticked. The value is matched by containment, not split on commas. For example, "Red,Blue"
-    ''' ticks "Red" and "Blue". Nothing leaves every item unticked.
+    ''' All items are unticked first, then each item whose whole text stands between commas in the
+    ''' value is ticked, a space after a comma aside. For example, "Red,Blue" ticks "Red" and
+    ''' "Blue" but not "Blu", and "Smith, Jones" ticks the item "Smith, Jones". Nothing leaves every
+    ''' item unticked.
     ''' </summary>
     Private Sub RefreshText(ByVal value As Object)
 
@@ -1155,7 +1157,7 @@ Partial Public Class BaseControlMultiSelect
             If value IsNot Nothing Then
                 Dim li As DevExpress.XtraEditors.Controls.CheckedListBoxItem
                 For Each li In CheckedListBox1.Items
-                    If value.ToString.Contains(CType(li, CheckedListBoxItem).Value.ToString) Then CType(li, CheckedListBoxItem).CheckState = CheckState.Checked
+                    If ("," & value.ToString.Replace(", ", ",") & ",").Contains("," & CType(li, CheckedListBoxItem).Value.ToString.Replace(", ", ",") & ",") Then CType(li, CheckedListBoxItem).CheckState = CheckState.Checked
                 Next
             End If
         Catch ex As Exception
@@ -1219,13 +1221,13 @@ Partial Public Class BaseControlMultiSelect
                     End If
                 Case ACTData.ACTTableName.TBL_COMPANY
                     If HostApplication.ApplicationState.CurrentCompany IsNot Nothing Then
-                        If EntityBindingSource.Current IsNot Nothing Then
+                        If EntityBindingSource Is Nothing OrElse EntityBindingSource.Current IsNot Nothing Then
                             DBFieldDescriptor.SetValue(HostApplication.ApplicationState.CurrentCompany, strValue)
                         End If
                     End If
                 Case ACTData.ACTTableName.TBL_GROUP
                     If HostApplication.ApplicationState.CurrentGroup IsNot Nothing Then
-                        If EntityBindingSource.Current IsNot Nothing Then
+                        If EntityBindingSource Is Nothing OrElse EntityBindingSource.Current IsNot Nothing Then
                             DBFieldDescriptor.SetValue(HostApplication.ApplicationState.CurrentGroup, strValue)
                         End If
                     End If
@@ -1270,6 +1272,7 @@ Partial Public Class BaseControlMultiSelect
     Private RefreshContacEventHandler As Act.Framework.MutableEntities.MutableEntity.UpdatedEventHandler = New Act.Framework.MutableEntities.MutableEntity.UpdatedEventHandler(AddressOf RefreshUI)
     Private RefreshListDetailsEventHandler As System.EventHandler = New System.EventHandler(AddressOf RefreshUI)
     Private VisibleEventHandler As System.EventHandler = New System.EventHandler(AddressOf UpdateUI)
+    Private _updatedContact As Act.Framework.Contacts.Contact = Nothing
 
     Private Sub Addhandlers()
         If Me.DesignMode Then Exit Sub
@@ -1289,6 +1292,7 @@ Partial Public Class BaseControlMultiSelect
                     AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                     If TableTypeParent = ACTData.ACTTableName.TBL_CONTACT Then
                         AddHandler HostApplication.ApplicationState.CurrentContact.Updated, RefreshContacEventHandler
+                        _updatedContact = HostApplication.ApplicationState.CurrentContact
                     End If
                 End If
 
@@ -1324,7 +1328,7 @@ Partial Public Class BaseControlMultiSelect
             RemoveHandler HostApplication.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
 
             If CheckedListBox1 IsNot Nothing Then RemoveHandler CheckedListBox1.ItemCheck, AddressOf checkedListBoxControl1_ItemCheck
-            If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then RemoveHandler HostApplication.ApplicationState.CurrentContact.Updated, RefreshContacEventHandler
+            If _updatedContact IsNot Nothing Then RemoveHandler _updatedContact.Updated, RefreshContacEventHandler : _updatedContact = Nothing
             RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
 
 
@@ -1426,7 +1430,8 @@ Partial Public Class BaseControlMultiSelect
         Dim backBrush As New SolidBrush(BackGroundColor)
         Dim rectTextBox As New Rectangle(0, 0, Me.Width, Me.Height)
         e.Graphics.FillRectangle(backBrush, rectTextBox)
-        Dim borderPen As New Pen(BorderColor, BorderSize)
+        backBrush.Dispose()
+        Using borderPen As New Pen(BorderColor, BorderSize)
 
         borderPen.Alignment = Drawing2D.PenAlignment.Inset
         ' The native border set in the constructor is cleared on each paint, so only the border
@@ -1472,6 +1477,7 @@ Partial Public Class BaseControlMultiSelect
             ' outside the rounded path. This branch needs a parent to be set.
             Dim ccc As New Pen(Me.Parent.BackColor, 2)
             e.Graphics.DrawRectangle(ccc, 0, 0, Me.Width - 0.5F, Me.Height - 0.5F)
+            ccc.Dispose()
 
             Dim rc As Rectangle = Me.ClientRectangle
             rc.X = rc.X
@@ -1493,7 +1499,9 @@ Partial Public Class BaseControlMultiSelect
                     rc.Inflate(-1, -1)
                     e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                     e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                    e.Graphics.DrawPath(New Pen(pthBrush, Me.BorderSize), gpath)
+                    Using pthPen As New Pen(pthBrush, Me.BorderSize)
+                        e.Graphics.DrawPath(pthPen, gpath)
+                    End Using
 
                 End Using
             End Using
@@ -1526,6 +1534,7 @@ Partial Public Class BaseControlMultiSelect
         Else
             e.Graphics.DrawRectangle(borderPen, 0, 0, Me.Width - 0.5F, Me.Height - 0.5F)
         End If
+        End Using
     End Sub
 
 
