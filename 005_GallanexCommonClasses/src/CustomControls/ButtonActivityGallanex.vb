@@ -456,9 +456,10 @@ Namespace CustomControls
         ' Load failures for assemblies or files get the detailed error window. All other errors
         ' show a message box, with the inner message first when there is one.
         If ex.Message.StartsWith("Could not load file or assembly") Or ex.Message.StartsWith("Could not find file") Then
-          Dim windowErrorDialog = New frmErrorVB(ex, "uibtnTest_Click")
+          Using windowErrorDialog As New frmErrorVB(ex, "uibtnTest_Click")
           windowErrorDialog.TopMost = True
           windowErrorDialog.ShowDialog(Me.HostApplication)
+          End Using
         Else
           'General Error message
           If ex.InnerException IsNot Nothing Then

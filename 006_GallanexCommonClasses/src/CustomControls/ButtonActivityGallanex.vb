@@ -43,7 +43,7 @@ Partial Public Class ButtonActivityGallanex
     Public Property Activity_Type() As String = "Call"
 
     <Category("Custom"), Browsable(True), Description("Set the selected user "),
-   DefaultValue("Call"), Editor(GetType(_ComponentEditors.myFormPropertyEditor), GetType(System.Drawing.Design.UITypeEditor))>
+   DefaultValue(""), Editor(GetType(_ComponentEditors.myFormPropertyEditor), GetType(System.Drawing.Design.UITypeEditor))>
     Public Property Activity_User() As String = String.Empty
 
     <Category("Custom"), Browsable(True), Description("Set the activity extended values "),
@@ -203,13 +203,14 @@ Partial Public Class ButtonActivityGallanex
         Try
             Me.RunDesignerWizard = True
             Me.Text = Me.ButtonText
-            Dim _wzd As New wzdActivityButtons(Me, HostFramework)
+            Using _wzd As New wzdActivityButtons(Me, HostFramework)
             If _wzd.ShowDialog(Me.HostApplication) = Windows.Forms.DialogResult.OK Then
                 Me.RunDesignerWizard = False
                 Return True
             Else
                 Return False
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "CompanyTextBox:LoadPreferences")
         End Try
@@ -486,13 +487,14 @@ Partial Public Class ButtonActivityGallanex
             ' Missing assembly and missing file errors go to the topmost error form. All other
             ' errors show the full exception text.
             If ex.Message.StartsWith("Could not load file or assembly") OrElse ex.Message.StartsWith("Could not find file") Then
-                Dim tmpError As New Gallanex.Common.Utilities.frmErrorVB(ex, "Button_Click")
+                Using tmpError As New Gallanex.Common.Utilities.frmErrorVB(ex, "Button_Click")
                 tmpError.TopMost = True
                 If HostApplication IsNot Nothing Then
                     tmpError.ShowDialog(HostApplication)
                 Else
                     tmpError.ShowDialog()
                 End If
+                End Using
             Else
                 System.Windows.Forms.MessageBox.Show(ex.ToString(), "RunCode", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             End If
