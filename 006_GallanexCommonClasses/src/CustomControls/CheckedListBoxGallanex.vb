@@ -130,6 +130,9 @@ Public Class CheckedListBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing before adding keeps the handler attached once, even when the same

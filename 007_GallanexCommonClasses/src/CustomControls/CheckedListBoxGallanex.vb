@@ -130,6 +130,9 @@ Namespace CustomControls
                 Return Me._EntityBindingSource
             End Get
             Set(ByVal value As System.Windows.Forms.BindingSource)
+                If Not Me._EntityBindingSource Is Nothing Then
+                    RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 Me._EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing the handler before adding it keeps a reassigned source from calling

@@ -126,6 +126,9 @@ Public Property EntityDescriptor() As ACT.Framework.CustomEntities.CustomEntityD
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing before adding keeps a single subscription when the same source is
