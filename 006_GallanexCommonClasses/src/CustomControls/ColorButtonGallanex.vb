@@ -150,7 +150,7 @@ Namespace CustomControls
 
 		End Sub
 
-		Private Sub ColorButtonGallanex_ButtonClick(sender As AttachedTo, e As EventArgs)
+		Private Sub ColorButtonGallanex_ButtonClick(sender As Object, e As EventArgs)
 			Try
 				' ValueColor reads this field, not the base selected colour, so the stored value
 				' changes only here or through the ValueColor setter.

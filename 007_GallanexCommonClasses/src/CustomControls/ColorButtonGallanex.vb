@@ -166,7 +166,7 @@ Public ReadOnly Property ACTPropertyName() As Object
     End Sub
 
 
-    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As AttachedTo, ByVal e As System.EventArgs)
+    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' ValueColor reports _Color to the bound field. Errors are logged rather than
             ' rethrown, so a failed pick keeps the previous colour.

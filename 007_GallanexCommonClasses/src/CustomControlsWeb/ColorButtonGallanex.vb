@@ -146,7 +146,7 @@ Public Class ColorButtonGallanex
         End If
     End Sub
 
-    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As CustomControls.AttachedTo, ByVal e As System.EventArgs)
+    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
 
         Catch ex As Exception

@@ -166,7 +166,7 @@ Namespace CustomControls
             End If
         End Sub
 
-        Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Janus.Windows.UI.AttachedTo, ByVal e As System.EventArgs)
+        Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
             Try
                 ' _Color follows the picker only when the button is clicked. On an error it is
                 ' logged and the previous colour is kept.

@@ -136,7 +136,7 @@ Public Property ACTSecurity() As String
 
     End Sub
 
-    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Gallanex.Common.Classes.CustomControls.AttachedTo, ByVal e As EventArgs)
+    Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
 
