@@ -289,7 +289,7 @@ Namespace CustomControls
                                   ByVal ItemGraphics As System.Drawing.Graphics, _
                                   ByVal ItemRectangle As System.Drawing.Rectangle)
             If Not IsSelected Then
-                ItemGraphics.FillRectangle(New System.Drawing.SolidBrush(System.Drawing.SystemColors.Window), ItemRectangle.Left, ItemRectangle.Top, ItemRectangle.Width, ItemRectangle.Height)
+                ItemGraphics.FillRectangle(System.Drawing.SystemBrushes.Window, ItemRectangle.Left, ItemRectangle.Top, ItemRectangle.Width, ItemRectangle.Height)
             Else
                 Dim HighlightPen As New System.Drawing.Pen(System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Highlight))
                 Dim HighlightBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Highlight))

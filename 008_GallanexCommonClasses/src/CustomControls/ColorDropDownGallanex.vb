@@ -369,7 +369,7 @@ Partial Public Class ColorDropDownGallanex
 
             ' Unselected items are repainted with the window colour, which removes any earlier
             ' highlight.
-            ItemGraphics.FillRectangle(New SolidBrush(SystemColors.Window), ItemRectangle.Left, ItemRectangle.Top, ItemRectangle.Width, ItemRectangle.Height)
+            ItemGraphics.FillRectangle(SystemBrushes.Window, ItemRectangle.Left, ItemRectangle.Top, ItemRectangle.Width, ItemRectangle.Height)
 
         Else
 
