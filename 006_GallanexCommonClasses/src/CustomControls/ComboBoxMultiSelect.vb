@@ -243,6 +243,9 @@ Namespace CustomControls
                 If Not (components Is Nothing) Then
                     components.Dispose()
                 End If
+                If dropdown IsNot Nothing Then
+                    dropdown.Dispose()
+                End If
             End If
             MyBase.Dispose(disposing)
         End Sub
@@ -270,6 +273,7 @@ Namespace CustomControls
 
                     dropdown.ddListBox.Items.Clear()
                     dropdown.ddListBoxChecked.Items.Clear()
+                    Me.Items.Clear()
 
                     If TypeOf Me.Parent Is CascadingPanel Then
 
@@ -765,7 +769,7 @@ Namespace CustomControls
 
             Public Function GetCheckedItemsStringValue() As String
                 Try
-                    If ddListBoxChecked.Visible = True Then
+                    If ccbParent.intListType = 1 Then
                         Dim ccbSR As New StringBuilder("")
                         Dim clbLength As Integer = ddListBoxChecked.CheckedItems.Count - 1
                         For i As Integer = 0 To clbLength
@@ -893,9 +897,9 @@ Namespace CustomControls
 
                     If ddListBox.Visible = True Then
                         If CType(ccbParent, ComboBoxGallanex).Value.ToString() <> String.Empty Then
-                            ' Add is offered only when the value is non-empty and IndexOf finds no
-                            ' match in the list. Tag carries the value that btnAdd_Click reads.
-                            If ddListBox.Items.IndexOf(ddListBox.Text) = -1 Then
+                            ' Add is offered only when the value is non-empty and no list entry
+                            ' matches it. Tag carries the value that btnAdd_Click reads.
+                            If ddListBox.FindStringExact(CType(ccbParent, ComboBoxGallanex).Value.ToString()) = -1 Then
                                 btnADD.Text = "Add '" & CType(ccbParent, ComboBoxGallanex).Value.ToString & "'"
                                 btnADD.Tag = CType(ccbParent, ComboBoxGallanex).Value.ToString
                                 btnADD.Enabled = True
@@ -918,12 +922,12 @@ Namespace CustomControls
 
                                 If Not ddListBoxChecked.Items(i).text = String.Empty Then
                                     Dim isThere As Boolean = False
-                                    ' Membership is tested by wrapping the stored value as ";
-                                    ' value;" and looking for "; item;". For example, "Red; Blue"
-                                    ' becomes "; Red; Blue;", which contains "; Blue;" but not ";
-                                    ' Bl;". The test hard-codes "; ", the default ValueSeparator.
-                                    Dim strSplitByItem As String = "; " & CType(ccbParent, ComboBoxGallanex).Value.ToString() & ";".ToString
-                                    Dim strTextItem As String = "; " + ddListBoxChecked.Items(i).text + ";"
+                                    ' Membership is tested by wrapping the stored value and the
+                                    ' item in ValueSeparator. For example, with "; " the value
+                                    ' "Red; Blue" becomes "; Red; Blue; ", which contains "; Blue; "
+                                    ' but not "; Bl; ".
+                                    Dim strSplitByItem As String = ccbParent.ValueSeparator & CType(ccbParent, ComboBoxGallanex).Value.ToString() & ccbParent.ValueSeparator
+                                    Dim strTextItem As String = ccbParent.ValueSeparator + ddListBoxChecked.Items(i).text + ccbParent.ValueSeparator
                                     isThere = strSplitByItem.Contains(strTextItem)
                                     ddListBoxChecked.SetItemChecked(i, isThere)
                                 Else

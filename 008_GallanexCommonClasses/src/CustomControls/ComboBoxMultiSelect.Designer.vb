@@ -8,6 +8,9 @@ Partial Class ComboBoxMultiSelect
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        If disposing AndAlso dropdown IsNot Nothing Then
+            dropdown.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
 #End Region

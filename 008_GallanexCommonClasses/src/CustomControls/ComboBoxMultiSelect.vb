@@ -245,6 +245,7 @@ Partial Public Class ComboBoxMultiSelect
                 ' reload.
                 dropdown.ddListBox.Items.Clear()
                 dropdown.ddListBoxChecked.Items.Clear()
+                Me.Items.Clear()
 
                 If TypeOf Parent Is PanelCascadeGallanex Then
                     Dim sqlFields = DirectCast(Parent, PanelCascadeGallanex).CascadingFields
@@ -707,10 +708,9 @@ Partial Public Class ComboBoxMultiSelect
 
         Public Function GetCheckedItemsStringValue() As String
             Try
-                ' Visible also reflects the dropdown form itself, so the checked list is read only
-                ' while the dropdown is shown. Otherwise this returns Nothing, not an empty
-                ' string.
-                If ddListBoxChecked.Visible Then
+                ' The checked list is read in checkbox mode, shown or not. Otherwise this returns
+                ' Nothing, not an empty string.
+                If ccbParent.intListType = 1 Then
                     Dim strBuilder As New StringBuilder("")
 
                     ' The [text] member is late-bound, so every checked item needs a text member.
@@ -828,7 +828,7 @@ Partial Public Class ComboBoxMultiSelect
                 oldStrValue = ccbParent.Text
                 If ddListBox.Visible Then
                     If CType(ccbParent, Gallanex.Common.Classes.CustomControls.ComboBoxGallanex).Value.ToString <> String.Empty Then
-                        If ddListBox.Items.IndexOf(ddListBox.Text) = -1 Then
+                        If ddListBox.FindStringExact(CType(ccbParent, Gallanex.Common.Classes.CustomControls.ComboBoxGallanex).Value.ToString) = -1 Then
                             ' In single mode, Add offers the current value when it is not yet an
                             ' entry. The value travels in Tag, which btnAdd_Click reads as
                             ' sender.Tag.
@@ -853,13 +853,12 @@ Partial Public Class ComboBoxMultiSelect
                         If CType(ccbParent, Gallanex.Common.Classes.CustomControls.ComboBoxGallanex).Text <> String.Empty Then
                             If Not ddListBoxChecked.Items(i).[text] = String.Empty Then
                                 Dim bolFound As Boolean = False
-                                ' An entry is checked when "; entry;" occurs inside "; value;".
-                                ' For a value of "Red; Blue", the string "; Red; Blue;" contains
-                                ' "; Blue;" but not "; Bl;", so partial names never match. This
-                                ' relies on the stored value using "; ", the default
-                                ' ValueSeparator.
-                                Dim strTextValue = "; " & CType(ccbParent, Gallanex.Common.Classes.CustomControls.ComboBoxGallanex).Value.ToString & ";".ToString
-                                Dim strText As String = "; " + ddListBoxChecked.Items(i).[text] + ";"
+                                ' An entry is checked when it occurs inside the value, both
+                                ' wrapped in ValueSeparator. For "; " and a value of "Red; Blue",
+                                ' "; Red; Blue; " contains "; Blue; " but not "; Bl; ", so partial
+                                ' names never match.
+                                Dim strTextValue = ccbParent.ValueSeparator & CType(ccbParent, Gallanex.Common.Classes.CustomControls.ComboBoxGallanex).Value.ToString & ccbParent.ValueSeparator
+                                Dim strText As String = ccbParent.ValueSeparator + ddListBoxChecked.Items(i).[text] + ccbParent.ValueSeparator
                                 bolFound = strTextValue.Contains(strText)
                                 ddListBoxChecked.SetItemChecked(i, bolFound)
                             Else
