@@ -32,7 +32,9 @@ Public Class PanelTransparentGallanex
 
       ' Alpha 128 of 255 gives about 50% black over the whole client area. The base OnPaint is not
       ' called, so Paint event handlers are never raised.
-      e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(128, 0, 0, 0)), Me.ClientRectangle)
+      Using tintBrush As New SolidBrush(Color.FromArgb(128, 0, 0, 0))
+         e.Graphics.FillRectangle(tintBrush, Me.ClientRectangle)
+      End Using
 
       ' Overrides the Panel.OnPaint()
    End Sub
