@@ -56,15 +56,15 @@ Public Class FormDataEntryGallanex
     ''' <summary>
     ''' Losing focus ends the drag.
     ''' </summary>
-    Private Sub Form_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         dragging = False
     End Sub
 
-    Private Sub Form_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         dragging = False
     End Sub
 
-    Private Sub Form_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub Form_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' A press on a SplitContainerControl does not start a drag, so moving its splitter
             ' leaves the window in place.
@@ -91,12 +91,12 @@ Public Class FormDataEntryGallanex
     End Sub
 
     ' Stop dragging.
-    Private Sub Form_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub Form_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseUp
         dragging = False
     End Sub
 
     ' Drag.
-    Private Sub Form_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub Form_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If dragging And Not resizing Then
                 Dim pt As New Point(e.X, e.Y)
