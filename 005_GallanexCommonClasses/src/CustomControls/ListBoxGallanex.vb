@@ -192,6 +192,7 @@ Namespace CustomControls
             ' Keys that arrive before the 750 ms tick add to the prefix. Once the tick fires, the
             ' prefix resets.
             TimerKeyPress.Interval = 750
+            TimerKeyPress.Stop()
             TimerKeyPress.Enabled = True
             Dim nIndex As Integer
             m_SearchString &= e.KeyChar

@@ -130,6 +130,7 @@ Public Class ListBoxGallanex
         Try
             If TimerKeyPress Is Nothing Then TimerKeyPress = New Timer()
             TimerKeyPress.Interval = 750
+            TimerKeyPress.Stop()
             TimerKeyPress.Enabled = True
             Dim intSelected As Integer
             ' Quick keys add up, so "s" then "m" searches "sm". FindString matches the first item

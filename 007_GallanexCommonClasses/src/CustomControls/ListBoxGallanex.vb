@@ -148,6 +148,7 @@ Namespace CustomControls
                 ' A pause of 750 ms lets the tick clear the prefix. Until then, each key appends
                 ' to it.
                 TimerKeyPress.Interval = 750
+                TimerKeyPress.Stop()
                 TimerKeyPress.Enabled = True
                 m_SearchString &= e.KeyChar
 

@@ -159,6 +159,7 @@ Public Class ListBoxGallanex
             ' Keys typed before the timer ticks extend the prefix. For example, "s" then "m"
             ' searches for "sm".
             TimerKeyPress.Interval = 750
+            TimerKeyPress.Stop()
             TimerKeyPress.Enabled = True
             m_SearchString = m_SearchString & e.KeyChar
             ' FindString does a case-insensitive prefix match and returns the first hit. A result
