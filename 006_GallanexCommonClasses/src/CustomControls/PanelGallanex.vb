@@ -417,7 +417,7 @@ Public Class PanelGallanex
             ' 15-pixel line, its top is 181.
             Dim dohlbl As Integer = Me.Height - lblFooterText.Font.GetHeight(e.Graphics) - 4
             If lblFooterText.Top <> dohlbl Then
-                lblFooterText.Location = New Point(77, dohlbl)
+                lblFooterText.Location = New Point(Me.CornerDiameter + 1, dohlbl)
             End If
 
             Dim pen As New System.Drawing.Pen(Me.BorderColor, Me.BorderSize)
@@ -470,23 +470,25 @@ Public Class PanelGallanex
                 ' This call ends with ResetClip, which drops the four corner exclusions set above,
                 ' so the header and footer ellipses drawn after it can paint into the corners
                 ' again.
-                FillRectangle(e.Graphics, brush, Right, Left, Height, Width, 10)
+                FillRectangle(e.Graphics, brush, 0, 0, Width, Height, 10)
                 lblHeaderText.Visible = HeaderVisible
                 If HeaderVisible Then
                     lblHeaderText.BringToFront()
                     lblHeaderText.BackColor = HeaderBackColor
 
-                    e.Graphics.FillEllipse(New SolidBrush(HeaderBackColor), New Rectangle(0, 0, CornerDiameter * 2, CornerDiameter * 2))
-                    e.Graphics.FillEllipse(New SolidBrush(HeaderBackColor), New Rectangle(Me.Width - CornerDiameter * 2, 0, CornerDiameter * 2, CornerDiameter * 2))
+                    Using hb As New SolidBrush(HeaderBackColor)
+                    e.Graphics.FillEllipse(hb, New Rectangle(0, 0, CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(hb, New Rectangle(Me.Width - CornerDiameter * 2, 0, CornerDiameter * 2, CornerDiameter * 2))
 
                     ' The header band starts at CornerDiameter / 2 + 6 and ends short of the label
                     ' by the diameter. With diameter 8 it starts at Y 10 and is the label height
                     ' minus 8 tall.
-                    e.Graphics.FillRectangle(New SolidBrush(HeaderBackColor), New Rectangle(0, CornerDiameter / 2 + 6, Me.Width, lblHeaderText.Size.Height - CornerDiameter))
+                    e.Graphics.FillRectangle(hb, New Rectangle(0, CornerDiameter / 2 + 6, Me.Width, lblHeaderText.Size.Height - CornerDiameter))
+                    End Using
                 Else
 
-                    e.Graphics.FillEllipse(New SolidBrush(BackGroundColor), New Rectangle(0, 0, CornerDiameter * 2, CornerDiameter * 2))
-                    e.Graphics.FillEllipse(New SolidBrush(BackGroundColor), New Rectangle(Me.Width - CornerDiameter * 2, 0, CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(brush, New Rectangle(0, 0, CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(brush, New Rectangle(Me.Width - CornerDiameter * 2, 0, CornerDiameter * 2, CornerDiameter * 2))
 
                 End If
 
@@ -495,13 +497,15 @@ Public Class PanelGallanex
                     lblFooterText.BringToFront()
                     lblFooterText.BackColor = FooterBackColor
 
-                    e.Graphics.FillEllipse(New SolidBrush(FooterBackColor), New Rectangle(0, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
-                    e.Graphics.FillEllipse(New SolidBrush(FooterBackColor), New Rectangle(Me.Width - (CornerDiameter + CornerDiameter) - 1, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
+                    Using fb As New SolidBrush(FooterBackColor)
+                    e.Graphics.FillEllipse(fb, New Rectangle(0, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(fb, New Rectangle(Me.Width - (CornerDiameter + CornerDiameter) - 1, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
 
-                    e.Graphics.FillRectangle(New SolidBrush(FooterBackColor), New Rectangle(0, lblFooterText.Top, Me.Width - 1, lblFooterText.Size.Height - CornerDiameter))
+                    e.Graphics.FillRectangle(fb, New Rectangle(0, lblFooterText.Top, Me.Width - 1, lblFooterText.Size.Height - CornerDiameter))
+                    End Using
                 Else
-                    e.Graphics.FillEllipse(New SolidBrush(BackGroundColor), New Rectangle(0, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
-                    e.Graphics.FillEllipse(New SolidBrush(BackGroundColor), New Rectangle(Me.Width - (CornerDiameter + CornerDiameter) - 1, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(brush, New Rectangle(0, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
+                    e.Graphics.FillEllipse(brush, New Rectangle(Me.Width - (CornerDiameter + CornerDiameter) - 1, Me.Height - (CornerDiameter + CornerDiameter), CornerDiameter * 2, CornerDiameter * 2))
 
                 End If
 
@@ -514,7 +518,9 @@ Public Class PanelGallanex
                     Using br As Brush = New SolidBrush(pen.Color)
                         e.Graphics.SmoothingMode = SmoothingMode.HighQuality
                         e.Graphics.InterpolationMode = InterpolationMode.HighQualityBicubic
-                        e.Graphics.DrawPath(New Pen(br, Me.BorderSize), path)
+                        Using p As New Pen(br, Me.BorderSize)
+                            e.Graphics.DrawPath(p, path)
+                        End Using
                     End Using
                 End Using
 
@@ -534,6 +540,8 @@ Public Class PanelGallanex
                 ' fill.
                 e.Graphics.DrawRectangle(pen, 0, 0, Me.Width - 0.5F, Me.Height - 0.5F)
             End If
+            pen.Dispose()
+            brush.Dispose()
 
 
         Catch ex As Exception
@@ -616,16 +624,17 @@ Public Class PanelGallanex
 
                 ' The cascading wizard copies its four results back only on OK. On cancel it falls
                 ' through and still returns True.
-                Dim wzd As New wzdDropdownCascade(DirectCast(Me, CascadingPanel), HostFramework)
+                Using wzd As New wzdDropdownCascade(DirectCast(Me, CascadingPanel), HostFramework)
                 If wzd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     Me1.CascadingFields = wzd.GetFieldsString.ToString
                     Me1.CascadingExcelFile = wzd.GetCascadingExcelFile
                     Me1.PickListExcelSheetName = wzd.GetCascadingExcelSheetName
                     Me1.PickListTable = wzd.GetPickListTable
                 End If
+                End Using
 
             Else
-                Dim lbl As New wzdPanelControl(Me)
+                Using lbl As New wzdPanelControl(Me)
                 ' The wizard edits its own PanelGallanex1 copy. Values are copied back only on OK;
                 ' on cancel this control is left untouched and False is returned.
                 If lbl.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
@@ -653,6 +662,7 @@ Public Class PanelGallanex
                 Else
                     Return False
                 End If
+                End Using
 
             End If
 
