@@ -229,6 +229,8 @@ Namespace CustomControls
 
             AddHandler btnFullSize.Click, AddressOf btnFullSize_click
 
+            ShowButtons()
+
 
             If Me.DesignMode = False Then
                 Me.Cursor = Cursors.Hand
@@ -284,6 +286,10 @@ Namespace CustomControls
 
         Private Sub RefreshDesignUI()
             Try
+                If lblActField IsNot Nothing Then
+                    Me.Controls.Remove(lblActField)
+                    lblActField.Dispose()
+                End If
                 lblActField = New Label
 
                 lblActField.Text = FieldName
@@ -298,8 +304,8 @@ Namespace CustomControls
 
                 lblActField.Width = 200
 
-                lblActField.Top = -CInt(Me.Height = 20)
-                lblActField.Left = -CInt(Me.Width = 40)
+                lblActField.Top = Me.Height - 20
+                lblActField.Left = Me.Width - 40
 
 
                 lblActField.BringToFront()
@@ -608,7 +614,9 @@ Namespace CustomControls
                                 = DialogResult.Yes Then
                 ' The single-argument SetDataObject places the data without keeping it after the
                 ' application exits.
-                Clipboard.SetDataObject(Me.Image)
+                If Me.Image IsNot Nothing Then
+                    Clipboard.SetDataObject(Me.Image)
+                End If
             End If
         End Sub
 
@@ -640,9 +648,11 @@ Namespace CustomControls
                 iBrowse.Title = "Impact"
 
                 If iBrowse.ShowDialog() = DialogResult.OK Then
-                    ' Image.FromFile keeps the file locked for as long as the image is alive. A
-                    ' file that cannot be read is logged and nothing is saved.
-                    Me.Image = System.Drawing.Image.FromFile(iBrowse.FileName)
+                    ' The file is read into memory so it is not kept locked. A file that cannot
+                    ' be read is logged and nothing is saved.
+                    Dim oldImage As Image = Me.Image
+                    Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(iBrowse.FileName)))
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                     SetValue()
                 End If
 
@@ -673,7 +683,7 @@ Namespace CustomControls
                     Exit Sub
                 End If
 
-                Dim frm As New Form
+                Using frm As New Form
                 ' Adds room for the caption and borders. Example: a 640x480 image opens a 650x510
                 ' window.
                 frm.Height = Me.Image.Height + 30
@@ -687,6 +697,7 @@ Namespace CustomControls
                 ' Shares the same Image object rather than copying it. The window is modal.
                 pic.Image = (Me.Image)
                 frm.ShowDialog()
+                End Using
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "btnFullSize_click")
             End Try
