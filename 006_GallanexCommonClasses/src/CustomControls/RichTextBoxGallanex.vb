@@ -164,14 +164,12 @@ Namespace CustomControls
                 If Me.DesignMode Then Return True
 
                 If RichTextBox1 IsNot Nothing Then
-                    If SelectionStart = -1 Then
+                    If SelectionStart <> -1 Then RichTextBox1.SelectionStart = SelectionStart
+                    If SelectionLength <> -1 Then RichTextBox1.SelectionLength = SelectionLength
+                    If SelectedText Is Nothing Then
                         RichTextBox1.Paste()
                     Else
-                        RichTextBox1.Paste()
-                    End If
-                    If SelectionLength = -1 Then
-                    Else
-
+                        RichTextBox1.SelectedText = SelectedText
                     End If
                     Return True
                 Else
@@ -383,6 +381,7 @@ Namespace CustomControls
             End Get
             Set(ByVal value As System.Windows.Forms.BindingSource)
 
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
                 _EntityBindingSource = value
                 Try
                     If value IsNot Nothing Then

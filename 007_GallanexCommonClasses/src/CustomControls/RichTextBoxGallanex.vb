@@ -427,6 +427,7 @@ Namespace CustomControls
 
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
 
                 If Not value Is Nothing Then

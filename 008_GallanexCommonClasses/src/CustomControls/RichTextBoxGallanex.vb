@@ -127,11 +127,8 @@ Partial Public Class RichTextBoxGallanex
                 Return True
             End If
 
-            ' -1 skips the insert. For any other value the text goes in at the current caret,
-            ' whatever position SelectionStart holds.
-            If SelectionStart <> -1 Then
-                Me.richEditControl1.Document.InsertText(Me.richEditControl1.Document.CaretPosition, SelectedText)
-            End If
+            ' The text goes in at the current caret, whatever position SelectionStart holds.
+            Me.richEditControl1.Document.InsertText(Me.richEditControl1.Document.CaretPosition, SelectedText)
 
             Return True
 
@@ -411,6 +408,7 @@ Partial Public Class RichTextBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
             _EntityBindingSource = value
 
             Try
