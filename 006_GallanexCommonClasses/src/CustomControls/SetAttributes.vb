@@ -41,7 +41,7 @@ Friend Class SetAttributes
 
                 Dim PickListAtt As Act.Framework.Database.PickListAttribute = FieldDescriptor.Attributes.Item(Act.Framework.Database.FieldProperty.PickListAttribute)
                 If PickListAtt IsNot Nothing Then
-                    LimitToList = False
+                    LimitToList = PickListAtt.IsLimitToList
                     ShowDescription = PickListAtt.ShowDescription
                     If LimitToList = True Then
                         If TypeOf sender Is ComboBox Then

@@ -32,7 +32,7 @@ Friend Class SetAttributes
                         Dim IsShowRowDescription As Boolean
                         Dim AttribPickList As PickListAttribute = CType(FieldDescriptor.Attributes(CType(7, FieldProperty)), PickListAttribute)
                         If AttribPickList IsNot Nothing Then
-                            IsPickListLimitToList = False
+                            IsPickListLimitToList = AttribPickList.IsLimitToList
                             IsShowRowDescription = AttribPickList.ShowDescription
 
                             If IsPickListLimitToList Then
