@@ -261,7 +261,7 @@ rawSql, "(?im)^\s*GO\s*$")
     Public Shared Function GetContactsfromPicker(ByVal HostApplication As ACTApplication, ByVal HostFramework As ACTFramework, ByVal cContactList As Act.Framework.Contacts.ContactList, ByVal sEntityName As String, ByVal UseExtendedPickerFrom As Boolean, ByVal OpenPickerEmpty As Boolean, ByVal OpenPickerCompanyContacts As Boolean, ApplicationMode As ApplicationMode) As Act.Framework.Contacts.ContactList
         Try
             If UseExtendedPickerFrom Then
-                Dim oformPicker As New frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, sEntityName, Nothing, True, HostApplicationType.ACTExtended, False, ApplicationMode)
+                Using oformPicker As New frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CONTACT, sEntityName, Nothing, True, HostApplicationType.ACTExtended, False, ApplicationMode)
                 ' Contacts in cContactList start out selected.
                 oformPicker.SelectedContactList = cContactList
                 If oformPicker.ShowDialog(HostApplication) = DialogResult.OK Then
@@ -269,6 +269,7 @@ rawSql, "(?im)^\s*GO\s*$")
                 Else
                     Return Nothing
                 End If
+                End Using
             Else
                 ' The picker lists every contact, sorted by last name and then first name.
                 Dim pLastname As Act.Framework.Contacts.ContactFieldDescriptor = HostFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.LASTNAME", True)
@@ -288,19 +289,24 @@ rawSql, "(?im)^\s*GO\s*$")
 
                 oformPicker.SelectedContactRequired = True
                 oformPicker.Text = "Select " & sEntityName
-                Dim pResult As DialogResult = oformPicker.ShowDialog()
-                If pResult = DialogResult.OK Then
-                    Return oformPicker.SelectedContacts
-                ElseIf pResult = DialogResult.Abort Then
-                    oformPicker = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteriaPicker), cContactList)
-                    If oformPicker.ShowDialog() = DialogResult.OK Then
+                Try
+                    Dim pResult As DialogResult = oformPicker.ShowDialog()
+                    If pResult = DialogResult.OK Then
                         Return oformPicker.SelectedContacts
+                    ElseIf pResult = DialogResult.Abort Then
+                        oformPicker.Dispose()
+                        oformPicker = New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(SortCriteriaPicker), cContactList)
+                        If oformPicker.ShowDialog() = DialogResult.OK Then
+                            Return oformPicker.SelectedContacts
+                        Else
+                            Return Nothing
+                        End If
                     Else
                         Return Nothing
                     End If
-                Else
-                    Return Nothing
-                End If
+                Finally
+                    oformPicker.Dispose()
+                End Try
 
             End If
         Catch ex As Exception
