@@ -95,8 +95,9 @@ Public Class ACTAPPFunctions
                             ' The framework path uses the runtime version string of the assembly
                             ' that defines FileLoadException, such as v4.0.30319, as the folder
                             ' under the Framework directory.
-                            Dim strsysFile As String = "C:\Windows\Microsoft.NET\Framework\" & eF.GetType().Assembly.ImageRuntimeVersion & "\" & eF.FileName & ".dll"
-                            Dim strnmssAPPdllFile As String = Windows.Forms.Application.StartupPath & "\Plugins\" & eF.FileName & ".dll"
+                            Dim strAsmName As String = If(eF.FileName, "").Split(","c)(0).Trim()
+                            Dim strsysFile As String = "C:\Windows\Microsoft.NET\Framework\" & eF.GetType().Assembly.ImageRuntimeVersion & "\" & strAsmName & ".dll"
+                            Dim strnmssAPPdllFile As String = Windows.Forms.Application.StartupPath & "\Plugins\" & strAsmName & ".dll"
 
                             ' The copy is offered only when the framework folder has the file and
                             ' the Plugins folder does not, so File.Copy never meets an existing
@@ -256,18 +257,21 @@ Public Class ACTAPPFunctions
                 HostFrameWork.Database.LockDatabase(Act.Framework.DatabaseLockReason.Administrative)
 
 
-                Dim DefineFieldsDialog As Act.UI.Database.DefineFieldsDialog = New Act.UI.Database.DefineFieldsDialog(HostFrameWork, Act.UI.Database.DefineFieldsDialogMode.Custom, recordtype)
-                DefineFieldsDialog.ShowDialog()
-
-
-                ' Failures in these cleanup steps are swallowed and never reach the outer log.
                 Try
-                    HostFrameWork.Database.UnlockDatabase()
-                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
-                    HostFrameWork.Fields.RefreshSchema()
+                    Dim DefineFieldsDialog As Act.UI.Database.DefineFieldsDialog = New Act.UI.Database.DefineFieldsDialog(HostFrameWork, Act.UI.Database.DefineFieldsDialogMode.Custom, recordtype)
+                    DefineFieldsDialog.ShowDialog()
 
-                Catch ex As Exception
+                Finally
 
+                    ' Failures in these cleanup steps are swallowed and never reach the outer log.
+                    Try
+                        HostFrameWork.Database.UnlockDatabase()
+                        Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                        HostFrameWork.Fields.RefreshSchema()
+
+                    Catch ex As Exception
+
+                    End Try
                 End Try
             Catch ex As Exception
                 LogError.Write(ex, "ACTAPPFunctions:AddField")
@@ -1391,7 +1395,7 @@ Public Class ACTAPPFunctions
                         Return ctlControl
                     End If
 
-                    ctlControl = FindControl(type, ctlControl)
+                    ctlControl = FindControlByToType(type, ctlControl)
                     If Not ctlControl Is Nothing Then
                         Return ctlControl
                     End If
@@ -1409,7 +1413,7 @@ Public Class ACTAPPFunctions
                         Return ctlControl
                     End If
 
-                    ctlControl = FindControl(ControlType, ctlControl)
+                    ctlControl = FindControlByToString(ControlType, ctlControl)
                     If Not ctlControl Is Nothing Then
                         Return ctlControl
                     End If

@@ -1027,7 +1027,7 @@ Public Class ACTAPPFunctions
         RenameURN("act-ui://com.act/application/menu/lookup/allcontacts", "&All Contacts", "&All " + Utilities.Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/lookup/contact", "Co&ntacts...", Utilities.Strings.SingularToPlural(NewMenuText) + "...", ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/lookup/contactactivity", "Contact Activit&y...", Utilities.Strings.SingularToPlural(NewMenuText) + " Activit&y...", ACTAPP, lOriginal)
-        RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Utilities.Strings.SingularToPlural(NewMenuText) + "A By Access...", ACTAPP, lOriginal)
+        RenameURN("act-ui://com.act/application/menu/lookup/ContactsByAccess", "&Contact By Access...", Utilities.Strings.SingularToPlural(NewMenuText) + " By Access...", ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/contact", "&Contacts", Utilities.Strings.SingularToPlural(NewMenuText), ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/contact/new", "&New Contact", "&New " + NewMenuText, ACTAPP, lOriginal)
         RenameURN("act-ui://com.act/application/menu/contact/duplicate", "Duplicat&e Contact", "Duplicat&e " + NewMenuText, ACTAPP, lOriginal)

@@ -1334,8 +1334,8 @@ Public Class ACTAPPFunctions
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Add(win_mnu)
 
             new_mnu = New Act.UI.Core.CommandBarButton("New " & CustomViewName & "...", "New " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName)
-            mod_mnu = New Act.UI.Core.CommandBarButton("Modify" & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName)
-            del_mnu = New Act.UI.Core.CommandBarButton("Delete" & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName)
+            mod_mnu = New Act.UI.Core.CommandBarButton("Modify " & CustomViewName & "...", "Modify " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName)
+            del_mnu = New Act.UI.Core.CommandBarButton("Delete " & CustomViewName & "...", "Delete " & CustomViewName, Nothing, "act-ui://com.act/application/menu/" & sEntityName & "/Delete:" & sEntityName)
 
             ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/New:" & sEntityName, Handler)
             ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" & sEntityName & "/Modify:" & sEntityName, Handler)
