@@ -421,14 +421,14 @@ Partial Public Class Activities
         Try
 
             ' On mobile the style is forced to Mobile. The ACT branch is never taken there, and
-            ' neither is the Impact branch of this overload.
+            ' Mobile uses the Impact branch of this overload.
             If Computer.isMobile Then cEditStyle = EditStyle.Mobile
             Select Case cEditStyle
                 Case EditStyle.ACT
                     HostApplication.UIActivityManager.ScheduleNewActivity(aActivityType, cContactList)
 
                     Return Nothing
-                Case EditStyle.Impact
+                Case EditStyle.Impact, EditStyle.Mobile
 
                     Dim cActivity As Activity = Nothing
 
@@ -451,7 +451,7 @@ Partial Public Class Activities
                         Return Nothing
 
                     End If
-                ' Mobile and any other style reach here, and Nothing is returned without any
+                ' Any other style reaches here, and Nothing is returned without any
                 ' activity being created.
                 Case Else
                     'do nothing
