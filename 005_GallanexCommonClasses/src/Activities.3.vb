@@ -239,9 +239,9 @@ Partial Public Class Activities
             Dim result As DialogResult = MessageBox.Show("Are you sure you want to delete these activities?", "Impact", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If result <> DialogResult.OK Then Return False
             For Each cActivity As Activity In ActivityList
-                ' Each activity gets a fresh accessor built from its own accessor id and name, so
-                ' mixed lists are deleted per owner.
-                DeleteActivity(HostFramework, cActivity, New ActivityAccessor(cActivity.AccessorId, cActivity.AccessorName, Nothing), bShowMessage)
+                ' Each activity uses the given accessor, or without one a fresh accessor built
+                ' from its own accessor id and name, so mixed lists are deleted per owner.
+                DeleteActivity(HostFramework, cActivity, cAccessor, bShowMessage)
             Next
             Return True
         Catch ex As Exception
@@ -306,8 +306,9 @@ Partial Public Class Activities
                         'Note that ShowDialog(owner) takes an IWin32Window as its parameter.
                         result = ClearActivityDialog.ShowDialog(HostApplication)
 
-                        ' Unlike the ACT branch, this removal check runs whatever the dialog
-                        ' returned, including Cancel.
+                        ' As in the ACT branch, this removal check runs only when the dialog
+                        ' returned OK.
+                        If result = DialogResult.OK Then
                         If GetActivityByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.FirstFutureInstance, True) Is Nothing Then
                             RaiseEvent EventAfterDelete(Activity)
                         Else
@@ -320,6 +321,7 @@ Partial Public Class Activities
                                     RaiseEvent EventAfterDelete(Activity)
                                 End If
                             End If
+                        End If
                         End If
                         Return result
                     Else

@@ -261,9 +261,9 @@ Partial Public Class Activities
                         End If
                 End Select
             Else
-                ' With lEdit False the activity is saved directly and control falls to the final
-                ' Return False, so callers get False on this path even when the save succeeds.
+                ' With lEdit False the activity is saved directly and True is returned.
                 cActivity.Update()
+                Return True
             End If
 
 
@@ -605,10 +605,10 @@ Partial Public Class Activities
             ' An exception stops the loop and is rethrown. Activities deleted before it stay
             ' deleted.
             For Each c As Act.Framework.Activities.Activity In ActivityList
-                ' Each activity gets an accessor built from its own organizer's user id. The
-                ' per-item result is ignored, so True is returned even if some items were
-                ' cancelled.
-                DeleteActivity(HostFramework, c, New ActivityAccessor(c.OrganizeUserId, Nothing, Nothing), bShowMessage)
+                ' Each activity uses the given accessor, or one built from its own organizer's
+                ' user id when none is given. The per-item result is ignored, so True is
+                ' returned even if some items were cancelled.
+                DeleteActivity(HostFramework, c, cAccessor, bShowMessage)
             Next
             Return True
 
@@ -679,8 +679,9 @@ Partial Public Class Activities
                         cDialog.GrantorContext = cGrantor
                         Dim cResult As DialogResult = DialogResult.None
                         cResult = cDialog.ShowDialog(HostApplication)
-                        ' Unlike the ACT style, the re-fetch and the EventAfterDelete checks here
-                        ' run whatever result the clear dialog returned, including Cancel.
+                        ' As in the ACT style, the re-fetch and the EventAfterDelete checks here
+                        ' run only when the clear dialog returned OK.
+                        If cResult = DialogResult.OK Then
                         Dim cActivity3 As Activity = Activities.GetActivityByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.CurrentInstancesOnly, True)
                         If cActivity3 Is Nothing Then
                             RaiseEvent EventAfterDelete(Activity)
@@ -702,6 +703,7 @@ Partial Public Class Activities
                                 End If
                             End If
 
+                        End If
                         End If
                         Return cResult
                     End If
@@ -737,7 +739,7 @@ Partial Public Class Activities
                     Else
                         If i.RecurSpec.Period <> Act.Framework.Period.Nonrecurring Then
                             'get the other summary record to compare the instances (if the other record is equal to this record, then delete the series. It is the last record in the series)
-                            Dim cActivity4 As Activity = Activities.GetActivityByGuid(HostFramework, i.ActivityId, FirstInstanceRestriction.CurrentInstancesOnly, True)
+                            Dim cActivity4 As Activity = Activities.GetActivityByGuid(HostFramework, i.ActivityId, FirstInstanceRestriction.FirstInstanceOnly, True)
                             If Not cActivity4 Is i Then
                                 'delete this occurrence from the calendar only
                                 RaiseEvent EventAfterDelete(i)

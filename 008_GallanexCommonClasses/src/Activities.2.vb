@@ -623,7 +623,7 @@ Partial Public Class Activities
             For Each oActivity In ActivityList
                 ' The first exception stops the loop and is rethrown. Activities deleted
                 ' before it stay deleted.
-                DeleteActivity(HostFramework, oActivity, New ActivityAccessor(oActivity.AccessorId, oActivity.AccessorName, Nothing), bShowMessage)
+                DeleteActivity(HostFramework, oActivity, cAccessor, bShowMessage)
             Next
 
             Return True

@@ -86,8 +86,9 @@ Partial Public Class Activities
                         cDialog.GrantorContext = cGrantor
                         bResult = DialogResult.None
                         bResult = cDialog.ShowDialog(HostApplication)
-                        ' This deletion check runs for every dialog result, not only OK as in the
-                        ' ACT branch.
+                        ' As in the ACT branch, this deletion check runs only when the dialog
+                        ' returned OK.
+                        If bResult = DialogResult.OK Then
                         If GetActivityByGuid(HostFramework, Activity.ActivityId, FirstInstanceRestriction.MostRecent, True) Is Nothing Then
                             RaiseEvent EventAfterDelete(Activity)
                         ElseIf Activity.RecurSpec.Period Then
@@ -95,6 +96,7 @@ Partial Public Class Activities
                             If Not cActivity Is Activity Then
                                 RaiseEvent EventAfterDelete(Activity)
                             End If
+                        End If
                         End If
                         Return bResult
                     Else
@@ -140,7 +142,7 @@ Partial Public Class Activities
                     If GetActivityByGuid(HostFramework, cActivity.ActivityId, FirstInstanceRestriction.MostRecent, True) Is Nothing Then
                         RaiseEvent EventAfterDelete(cActivity)
                     ElseIf cActivity.RecurSpec.Period Then
-                        Dim cRecurActivity As Activity = GetActivityByGuid(HostFramework, cActivity.ActivityId, FirstInstanceRestriction.MostRecent, True)     ' The Activity data.
+                        Dim cRecurActivity As Activity = GetActivityByGuid(HostFramework, cActivity.ActivityId, FirstInstanceRestriction.NextUpcoming, True)     ' The Activity data.
                         If Not cRecurActivity Is cActivity Then
                             RaiseEvent EventAfterDelete(cActivity)
                         End If
