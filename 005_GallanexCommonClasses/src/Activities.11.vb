@@ -707,13 +707,17 @@ Partial Public Class Activities
                         ' Setting BoundMode changes the grid column itself, so it affects every
                         ' row, not only this one.
                         GridexColumn.BoundMode = ColumnBoundMode.UnBound
-                        cRow.Item(GridexColumn.DataMember) =
-                            CurrentNote(GridexColumn.DataMember.Replace("NOTE ", "")).ToString()
+                        If Not CurrentNote Is Nothing Then
+                            cRow.Item(GridexColumn.DataMember) =
+                                CurrentNote(GridexColumn.DataMember.Replace("NOTE ", "")).ToString()
+                        End If
 
                     ElseIf GridexColumn.DataMember.ToUpper.StartsWith("HISTORY ") Then
                         GridexColumn.BoundMode = ColumnBoundMode.UnBound
-                        cRow.Item(GridexColumn.DataMember) =
-                            CurrentHistoryItem(GridexColumn.DataMember.Replace("HISTORY ", "")).ToString()
+                        If Not CurrentHistoryItem Is Nothing Then
+                            cRow.Item(GridexColumn.DataMember) =
+                                CurrentHistoryItem(GridexColumn.DataMember.Replace("HISTORY ", "")).ToString()
+                        End If
 
                     ElseIf GridexColumn.DataMember.ToUpper.StartsWith("ACTIVITY ") Then
                         ' The ACTIVITY branch has its own Try. A failing field is logged, the loop
@@ -739,17 +743,17 @@ Partial Public Class Activities
                                         If ContactTimeZoneFD IsNot Nothing Then
                                             ' The shift is the first linked contact's stored
                                             ' offset minus this machine's UTC offset at the
-                                            ' activity's time, in whole hours. A contact value of 2 on a +1
+                                            ' activity's time, in hours. A contact value of 2 on a +1
                                             ' machine moves the time forward one hour; a value of
                                             ' -5 on the same machine moves it back six.
-                                            ' TimeSpan.Hours drops the minutes, so a +5:30 machine
-                                            ' offset counts as 5. If the stored value can't be
+                                            ' Minutes count too, so a +5:30 machine
+                                            ' offset counts as 5.5. If the stored value can't be
                                             ' converted by Convert.ToInt32, the ACTIVITY handler
                                             ' logs it and the cell stays unset.
                                             cRow.Item(GridexColumn.DataMember) =
                                                 CurrentActivity.OccurTime.AddHours(
                                                     (Convert.ToInt32(ContactTimeZoneFD.GetValue(cContactList(0))) -
-                                                     TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).Hours))
+                                                     TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).TotalHours))
 
                                         End If
                                     End If

@@ -691,7 +691,9 @@ Partial Public Class Activities
                         ' The source column name is the DataMember with "NOTE " removed. There
                         ' is no inner Try here, so a failure goes to the outer handler and the
                         ' remaining columns of this row are not filled.
-                        cRow(cColumn.DataMember) = RelatedData.Item(cColumn.DataMember.Replace("NOTE ", "")).ToString
+                        If Not RelatedData Is Nothing Then
+                            cRow(cColumn.DataMember) = RelatedData.Item(cColumn.DataMember.Replace("NOTE ", "")).ToString
+                        End If
 
                     ElseIf cColumn.DataMember.ToUpper.StartsWith("HISTORY ") Then
 
@@ -700,7 +702,9 @@ Partial Public Class Activities
 
                         ' The source column name is the DataMember with "HISTORY " removed. As
                         ' with NOTE, a failure skips the rest of the row.
-                        cRow(cColumn.DataMember) = RowData.Item(cColumn.DataMember.Replace("HISTORY ", "")).ToString
+                        If Not RowData Is Nothing Then
+                            cRow(cColumn.DataMember) = RowData.Item(cColumn.DataMember.Replace("HISTORY ", "")).ToString
+                        End If
                     ElseIf cColumn.DataMember.ToUpper().StartsWith("ACTIVITY ") Then
                         Try
                             ' These names are matched exactly and case-sensitively. Several
@@ -722,10 +726,10 @@ Partial Public Class Activities
                                             ' contact's whole-hour UTC value minus the local
                                             ' offset hours. For example, a contact value of -5
                                             ' with a local offset of +1 shifts the time by -6
-                                            ' hours. .Hours drops minutes, so a +5:30 offset
-                                            ' counts as 5. The local offset is taken at the
+                                            ' hours. Minutes count too, so a +5:30 offset
+                                            ' counts as 5.5. The local offset is taken at the
                                             ' activity's time.
-                                            cRow(cColumn.DataMember) = CurrentActivity.OccurTime.AddHours(Convert.ToInt32(UTCcode.GetValue(oContactList(0))) - TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).Hours)
+                                            cRow(cColumn.DataMember) = CurrentActivity.OccurTime.AddHours(Convert.ToInt32(UTCcode.GetValue(oContactList(0))) - TimeZone.CurrentTimeZone.GetUtcOffset(CurrentActivity.OccurTime).TotalHours)
                                         End If
                                     End If
 

@@ -557,10 +557,10 @@ Partial Public Class Activities
 
                     ElseIf GridExcolumn.DataMember.ToUpper.StartsWith("NOTE ") Then
                         GridExcolumn.BoundMode = ColumnBoundMode.UnBound
-                        cRow(GridExcolumn.DataMember) = cved(GridExcolumn.DataMember.Replace("NOTE ", "")).ToString()
+                        If Not cved Is Nothing Then cRow(GridExcolumn.DataMember) = cved(GridExcolumn.DataMember.Replace("NOTE ", "")).ToString()
                     ElseIf GridExcolumn.DataMember.ToUpper.StartsWith("HISTORY ") Then
                         GridExcolumn.BoundMode = ColumnBoundMode.UnBound
-                        cRow(GridExcolumn.DataMember) = cHistoryRow(GridExcolumn.DataMember.Replace("HISTORY ", "")).ToString()
+                        If Not cHistoryRow Is Nothing Then cRow(GridExcolumn.DataMember) = cHistoryRow(GridExcolumn.DataMember.Replace("HISTORY ", "")).ToString()
                     ElseIf GridExcolumn.DataMember.ToUpper.StartsWith("ACTIVITY ") Then
                         Try
 
