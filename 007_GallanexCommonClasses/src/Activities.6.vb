@@ -40,7 +40,7 @@ Partial Public Class Activities
 
             cRow("ACTIVITY ACCESSORID") = oContact.ID
             cRow("ACTIVITY AccessorName") = oContact.LastEditor
-            cRow("ACTIVITY AccessorName") = oContact.LastModified
+            cRow("ACTIVITY EditDate") = oContact.LastModified
             cRow("ACTIVITY AccessorActivityId") = oContact.ID
             cRow("ACTIVITY ActivityId") = oContact.ID
             cRow("ACTIVITY ActivityIdString") = oContact.ID.ToString

@@ -49,7 +49,7 @@ Partial Public Class Activities
             ' therefore produce rows with the same ActivityId.
             cRow.Item("ACTIVITY ACCESSORID") = oContact.ID
             cRow.Item("ACTIVITY AccessorName") = oContact.LastEditor
-            cRow.Item("ACTIVITY AccessorName") = oContact.LastModified
+            cRow.Item("ACTIVITY EditDate") = oContact.LastModified
             cRow.Item("ACTIVITY AccessorActivityId") = oContact.ID
             cRow.Item("ACTIVITY ActivityId") = oContact.ID
             cRow.Item("ACTIVITY ActivityIdString") = oContact.ID.ToString
