@@ -172,25 +172,25 @@ Partial Public Class Activities
 
                     Case 9 'decimal
                         Try
-                            ReturnedIntegerValue = CInt(FieldDescriptor.GetValue(CurrentActivity))
+                            Dim ReturnedDecimalValue As Decimal = CDec(FieldDescriptor.GetValue(CurrentActivity))
 
-                            If ReturnedIntegerValue = 0 Then
+                            If ReturnedDecimalValue = 0 Then
                                 ReturnString = ""
                             Else
-                                ' The "d" format gives plain digits with a leading minus sign,
-                                ' so -42 gives "-42".
-                                ReturnString = ReturnedIntegerValue.ToString("d")
+                                ' The default format gives plain digits with a leading minus sign,
+                                ' so -42.5 gives "-42.5".
+                                ReturnString = ReturnedDecimalValue.ToString()
                             End If
                         Catch
                         End Try
                     Case 7 'ulong
                         Try
-                            ReturnedIntegerValue = CInt(FieldDescriptor.GetValue(CurrentActivity))
+                            Dim ReturnedDecimalValue As Decimal = CDec(FieldDescriptor.GetValue(CurrentActivity))
 
-                            If ReturnedIntegerValue = 0 Then
+                            If ReturnedDecimalValue = 0 Then
                                 ReturnString = ""
                             Else
-                                ReturnString = ReturnedIntegerValue.ToString("d")
+                                ReturnString = ReturnedDecimalValue.ToString()
                             End If
                         Catch
                         End Try

@@ -140,13 +140,13 @@ Partial Public Class Activities
                     End Try
                 Case FieldDataType.Currency
                     Try
-                        iTemp = CType(oFieldDesc.GetValue(CurrentActivity), Integer)
-                        If iTemp = Nothing Then
+                        Dim decValue As Decimal = CDec(oFieldDesc.GetValue(CurrentActivity))
+                        If decValue = 0 Then
                             sReturn = ""
                         Else
                             ' The "c" format follows the current culture, e.g. 1500 becomes
                             ' "$1,500.00" under en-US.
-                            sReturn = iTemp.ToString("c")
+                            sReturn = decValue.ToString("c")
                         End If
                     Catch
 

@@ -164,11 +164,11 @@ Partial Public Class Activities
                 Case FieldDataType.Currency
 
                     Try
-                        iTempValue = CType(Field.GetValue(CurrentActivity), Integer)
-                        If iTempValue = Nothing Then
+                        Dim decValue As Decimal = CDec(Field.GetValue(CurrentActivity))
+                        If decValue = 0 Then
                             sTableValue = ""
                         Else
-                            sTableValue = iTempValue.ToString("c")
+                            sTableValue = decValue.ToString("c")
                         End If
 
                     Catch ex As Exception
@@ -177,11 +177,11 @@ Partial Public Class Activities
 
                 Case FieldDataType.Decimal
                     Try
-                        iTempValue = CType(Field.GetValue(CurrentActivity), Integer)
-                        If iTempValue = Nothing Then
+                        Dim decValue As Decimal = CDec(Field.GetValue(CurrentActivity))
+                        If decValue = 0 Then
                             sTableValue = ""
                         Else
-                            sTableValue = iTempValue.ToString("d")
+                            sTableValue = decValue.ToString()
                         End If
 
                     Catch ex As Exception
