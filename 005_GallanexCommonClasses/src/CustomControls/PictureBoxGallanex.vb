@@ -47,7 +47,7 @@ Public Class PictureBoxGallanex
         btnCut.Visible = True
         btnCut.Enabled = True
         btnCut.BringToFront()
-        btnFullSize.UseVisualStyleBackColor = True
+        btnCut.UseVisualStyleBackColor = True
         AddHandler btnCut.Click, AddressOf btnCut_click
 
         btnCopy.Image = ImageList1.Images.Item("Copy.bmp")

@@ -84,7 +84,7 @@ Namespace CustomControls
             btnCut.Visible = True
             btnCut.Enabled = True
             btnCut.BringToFront()
-            btnFullSize.UseVisualStyleBackColor = True
+            btnCut.UseVisualStyleBackColor = True
             AddHandler btnCut.Click, AddressOf Me.btnCut_click
 
             btnCopy.Image = ImageList1.Images("Copy.bmp")

@@ -61,7 +61,7 @@ Public Class PictureBoxGallanex
         Me.btnCut.Visible = True
         Me.btnCut.Enabled = True
         Me.btnCut.BringToFront()
-        Me.btnFullSize.UseVisualStyleBackColor = True
+        Me.btnCut.UseVisualStyleBackColor = True
         AddHandler Me.btnCut.Click, AddressOf btnCut_click
 
         '

@@ -89,7 +89,7 @@ Partial Public Class PictureBoxGallanex
         btnCut.Enabled = True
         ' The buttons are child controls, brought to the front so they are drawn over the picture.
         btnCut.BringToFront()
-        btnFullSize.UseVisualStyleBackColor = True
+        btnCut.UseVisualStyleBackColor = True
         AddHandler btnCut.Click, AddressOf btnCut_click
 
         btnCopy.Image = ImageList1.Images("Copy.bmp")
