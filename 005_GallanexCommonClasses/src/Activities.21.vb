@@ -641,7 +641,7 @@ Partial Public Class Activities
 
 
                 For Each drRules In ds.Tables(0).Rows
-                    If drRules("Key") = User.Key.ToString Then
+                    If drRules("Key") = User.Key.ToString OrElse drRules("Key").ToString = User.ContactId.ToString Then
 
                         drRules("Key") = User.ContactId
                         drRules.AcceptChanges()
@@ -673,7 +673,7 @@ Partial Public Class Activities
                 drRules = ds.Tables(0).Rows(intRowId)
 
                 For Each User As ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
-                    If drRules("Column2") = User.Name Then
+                    If drRules("Column2") = User.Name OrElse drRules("Key").ToString = User.ContactId.ToString Then
 
 
                         blnFound = True

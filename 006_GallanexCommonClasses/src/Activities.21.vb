@@ -65,7 +65,7 @@ Partial Public Class Activities
                 ' Tables(0) is searched while new rows go to Tables("Rules"), so Rules has to
                 ' stay the first table for the match and the add to work on the same rows.
                 For Each row As DataRow In rules.Tables(0).Rows
-                    If row.Item("Key") = oAvailUser.Key.ToString Then
+                    If row.Item("Key") = oAvailUser.Key.ToString OrElse row.Item("Key").ToString = oAvailUser.ContactId.ToString Then
                         row.Item("Key") = oAvailUser.ContactId
                         ' AcceptChanges right after rewriting Key leaves the row in the
                         ' unchanged state, so the rewrite is not tracked as a pending edit.
@@ -90,16 +90,15 @@ Partial Public Class Activities
 
             Dim drDeleteArray As New ArrayList
 
-            ' Stale rows are found by matching the name in Column2, not the Key. A row whose
-            ' Key matched above but whose stored name differs from the user's current name is
-            ' dropped here.
+            ' Stale rows are found by matching the name in Column2 or the Key, so a row whose
+            ' stored name differs from the user's current name is kept while its Key matches.
             For I As Integer = 0 To rules.Tables(0).Rows.Count - 1
                 found = False
                 sRow = rules.Tables(0).Rows(I)
                 For Each oAvailUser As ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
 
 
-                    If sRow(ACTAvailUserColumnHeader) = oAvailUser.Name Then
+                    If sRow(ACTAvailUserColumnHeader) = oAvailUser.Name OrElse sRow("Key").ToString = oAvailUser.ContactId.ToString Then
                         found = True
                         Exit For
                     End If

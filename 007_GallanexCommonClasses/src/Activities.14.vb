@@ -54,7 +54,7 @@ Partial Public Class Activities
             For Each AvailUser As AvailUser In HostFramework.Activities.GetAvailUsers
                 bAdded = False
                 For Each drow In rTable.Tables(0).Rows
-                    If drow.Item("Key") = AvailUser.Key.ToString Then
+                    If drow.Item("Key") = AvailUser.Key.ToString OrElse drow.Item("Key").ToString = AvailUser.ContactId.ToString Then
                         drow.Item("Key") = AvailUser.ContactId
                         drow.AcceptChanges()
                         bAdded = True
@@ -85,9 +85,9 @@ Partial Public Class Activities
                 bFound = False
                 drow = rTable.Tables(0).Rows(I)
                 For Each AvailUser As AvailUser In HostFramework.Activities.GetAvailUsers
-                    ' Removal matches on the name in Column2, not on Key, so the row of a user
-                    ' whose name changed is dropped here.
-                    If drow.Item("Column2") = AvailUser.Name Then
+                    ' Removal matches on the name in Column2 or on Key, so the row of a user
+                    ' whose name changed is kept.
+                    If drow.Item("Column2") = AvailUser.Name OrElse drow.Item("Key").ToString = AvailUser.ContactId.ToString Then
                         bFound = True
                         Exit For
                     End If
@@ -160,9 +160,9 @@ Partial Public Class Activities
                 bFound = False
                 drow = rTable.Tables(0).Rows(I)
                 For Each oteam As Team In HostFramework.Teams.Teams
-                    ' The whole label is compared, so a team whose member count has changed no
-                    ' longer matches and its row is removed in this pass.
-                    If drow.Item("Column2") = oteam.Name & " (" & oteam.Roster.Length.ToString & ")" Then
+                    ' The label or the team ID is compared, so a team whose member count has
+                    ' changed keeps its row.
+                    If drow.Item("Column2") = oteam.Name & " (" & oteam.Roster.Length.ToString & ")" OrElse drow.Item("Key").ToString = oteam.ID.ToString Then
                         bFound = True
                         Exit For
                     End If

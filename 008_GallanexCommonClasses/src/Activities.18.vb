@@ -307,7 +307,7 @@ Partial Public Class Activities
 
                 For Each row As DataRow In myRules.Tables(0).Rows
 
-                    If row("Key") = user.Key.ToString Then
+                    If row("Key") = user.Key.ToString OrElse row("Key").ToString = user.ContactId.ToString Then
                         row("Key") = user.ContactId
                         row.AcceptChanges()
                         blnFound = True
@@ -339,7 +339,7 @@ Partial Public Class Activities
                 Dim row As DataRow = myRules.Tables(0).Rows(a)
                 ' The user list is fetched again for every row in this pass.
                 For Each user As ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
-                    If row("Column2") = user.Name Then
+                    If row("Column2") = user.Name OrElse row("Key").ToString = user.ContactId.ToString Then
                         blnFound = True
                         Exit For
                     End If
@@ -420,9 +420,9 @@ Partial Public Class Activities
 
                 Dim row As DataRow = myRules.Tables(0).Rows(a)
                 For Each tm As Teams.Team In HostFramework.Teams.Teams
-                    ' The removal pass compares the full label including the roster count, so
-                    ' the stored text must equal the current name and count exactly.
-                    If row("Column2") = tm.Name & " (" & tm.Roster.Length.ToString() & ")" Then
+                    ' The removal pass compares the full label including the roster count, or
+                    ' the team ID, so a team whose member count has changed keeps its row.
+                    If row("Column2") = tm.Name & " (" & tm.Roster.Length.ToString() & ")" OrElse row("Key").ToString = tm.ID.ToString Then
                         blnFound = True
                         Exit For
                     End If
