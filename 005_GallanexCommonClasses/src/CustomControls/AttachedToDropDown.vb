@@ -144,7 +144,7 @@ Public Class AttachedToDropDown
   <Browsable(True), Category("ACT!"), TypeConverter(GetType(ACTTableTypeConverterWithEntity))>
   Public Property EntityName() As String
     Get
-      Return ACTTable
+      Return _EntityName
     End Get
     Set(value As String)
       _EntityName = value

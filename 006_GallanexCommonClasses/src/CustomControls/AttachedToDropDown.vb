@@ -221,7 +221,7 @@ Namespace CustomControls
         <Browsable(True), Category("ACT!"), TypeConverter(GetType(ACTTableTypeConverterWithEntity))> _
         Public Property EntityName() As String
             Get
-                Return ACTTable
+                Return _EntityName
             End Get
             Set(ByVal Value As String)
                 _EntityName = Value
