@@ -569,37 +569,28 @@ Public Class Math
 
                     Try
                         'Set Result Field
-                        Dim strResultFieldAliasSaved As String = strResultFieldAlias
                         If strResultFieldAlias <> "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 oContactField = Contacts.GetContactFieldDescriptorByANY(strResultFieldAlias, HostFramework)
-                                strResultFieldAlias = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_COMPANY Then
                                 oCompanyField = Companies.GetCompanyFieldDescriptorByANY(strResultFieldAlias, HostFramework)
-                                strResultFieldAlias = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_GROUP Then
                                 oGroupField = Groups.GetGroupFieldDescriptorByANY(strResultFieldAlias, HostFramework)
-                                strResultFieldAlias = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_OPPORTUNITY Then
                                 oOpportunityFieldDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, strResultFieldAlias)
-                                strResultFieldAlias = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
                                 oProductFieldDescriptor = Products.GetFieldDescriptorByAlias(strResultFieldAlias, ProductManager)
                                 If oProductFieldDescriptor Is Nothing Then
                                     oProductFieldDescriptor = Products.GetFieldDescriptorByDisplayName(strResultFieldAlias, ProductManager)
                                 End If
-                                strResultFieldAlias = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_ACTIVITY Then
                                 'Not Used
-                                strResultFieldAlias = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
                                 oCustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(strResultFieldAlias, EntityManager)
-                                strResultFieldAlias = ""
 
                             End If
                         End If
-                        strResultFieldAlias = strResultFieldAliasSaved
                         'Set Value
                         Dim lstrValue As Object = Nothing
 

@@ -669,42 +669,33 @@ Public Class Math
                         ' The descriptor is resolved first; the name is kept for the fallback
                         ' lookups when a write fails, and only the literal "(none)" blocks the
                         ' write at the later check. The activity table has no write branch.
-                        Dim ResultFieldSaved As String = ResultField
                         If ResultField <> "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 ResultFieldContact = Contacts.GetContactFieldDescriptorByANY(ResultField, HostFramework)
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_COMPANY Then
                                 ResultFieldCompany = Companies.GetCompanyFieldDescriptorByANY(ResultField, HostFramework)
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_GROUP Then
                                 ResultFieldGroup = Groups.GetGroupFieldDescriptorByANY(ResultField, HostFramework)
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_OPPORTUNITY Then
                                 ResultFieldOpportunity = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, ResultField)
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
                                 ResultFieldProduct = Products.GetFieldDescriptorByAlias(ResultField, ProductManager)
                                 If ResultFieldProduct Is Nothing Then
                                     ResultFieldProduct = Products.GetFieldDescriptorByDisplayName(ResultField, ProductManager)
                                 End If
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_ACTIVITY Then
-                                ResultField = ""
 
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
                                 ResultFieldCustom = CustomSubEntity.GetFieldDescriptorByANYString(ResultField, EntityManager)
-                                ResultField = ""
 
                             End If
 
                         End If
-                        ResultField = ResultFieldSaved
 
                         Dim strResults As Object = Nothing
                         ' An empty expression, from a blank Formula or an unresolved field,

@@ -1066,32 +1066,23 @@ Public Class Math
                         ' belong to the host entity. If it cannot be resolved, the descriptor
                         ' stays Nothing and reading ACTFieldType in the write below throws.
                         ' sFieldUpdate is kept for the fallback lookups when a write fails.
-                        Dim sFieldUpdateSaved As String = sFieldUpdate
                         If Not sFieldUpdate = "(none)" Then
                             If HostTableName = ACTData.ACTTableName.TBL_CONTACT Then
                                 cContactAttributeDescriptor = Contacts.GetContactFieldDescriptorByANY(sFieldUpdate, HostFramework)
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_COMPANY Then
                                 cCompanyAttributeDescriptor = Companies.GetCompanyFieldDescriptorByANY(sFieldUpdate, HostFramework)
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_GROUP Then
                                 cGroupAttributeDescriptor = Groups.GetGroupFieldDescriptorByANY(sFieldUpdate, HostFramework)
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_OPPORTUNITY Then
                                 cOpportunityAttributeDescriptor = Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, sFieldUpdate)
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
                                 cProductFieldDescriptor = Products.GetFieldDescriptorByAlias(sFieldUpdate, ProductManager)
                                 If cProductFieldDescriptor Is Nothing Then cProductFieldDescriptor = Products.GetFieldDescriptorByDisplayName(sFieldUpdate, ProductManager)
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_ACTIVITY Then
-                                sFieldUpdate = ""
                             ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
                                 cCustomFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(sFieldUpdate, EntityManager)
-                                sFieldUpdate = ""
                             End If
                         End If
-                        sFieldUpdate = sFieldUpdateSaved
 
                         ' A formula that wraps a date token in '#' gets doubled hashes after
                         ' substitution, because date values are already inlined as #value#. So
