@@ -918,11 +918,7 @@ Partial Public Class BaseControlClock
             If Me.DesignMode = True Then
                 Return (_fontUnFocus)
             Else
-                If Me.Enabled = False Then
-                    Return (_fontFocusColor)
-                Else
-                    Return (_fontFocusColor)
-                End If
+                Return (_fontFocusColor)
             End If
 
         End Get

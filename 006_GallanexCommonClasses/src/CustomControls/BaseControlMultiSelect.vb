@@ -613,11 +613,7 @@ Partial Public Class BaseControlMultiSelect
             If Me.DesignMode Then Return _fontUnFocus
             ' The stored colour is returned outside the designer; in the designer the unfocused
             ' colour is used.
-            If Me.Enabled = False Then
-                Return _fontFocusColor
-            Else
-                Return _fontFocusColor
-            End If
+            Return _fontFocusColor
         End Get
         Set(ByVal value As Color)
             _fontFocusColor = value
