@@ -236,24 +236,9 @@ Namespace CustomControls
                         If TypeOf value Is String Then 'if the contents is a string then just add it to the control value
                             If Not value = Nothing Then
                                 Me.Text = value
-                            ElseIf value = String.Empty Then
+                            Else
                                 Me.SelectedIndex = -1
                                 Me.Text = String.Empty
-                            Else
-                                Select Case CType(ACTFieldDescriptor, MutableEntityFieldDescriptor).ACTFieldType
-                                    Case ACTFieldType.CurrencyMultiCurrency
-                                        Me.Text = Convert.ToDecimal(value).ToString("c" & DecimalDigits.ToString)
-                                    Case ACTFieldType.CurrencyMonoCurrency
-                                        Me.Text = Convert.ToDecimal(value).ToString("n" & DecimalDigits.ToString)
-                                    Case ACTFieldType.Number
-                                        Me.Text = Convert.ToSingle(value).ToString("n0")
-                                    Case Else
-                                        If value.Length > MaxLength And MaxLength <> 0 Then
-                                            Me.Text = value.Substring(0, MaxLength)
-                                        Else
-                                            Me.Text = value
-                                        End If
-                                End Select
                             End If
                         Else
                             If TypeOf value Is Integer Or TypeOf value Is Decimal Then

@@ -322,26 +322,9 @@ Public Class ComboBoxGallanex
                     If TypeOf value Is String Then
                         If Not value = Nothing Then
                             Me.Text = value
-                        ElseIf value = String.Empty Then
+                        Else
                             Me.SelectedIndex = -1
                             Me.Text = String.Empty
-                        Else
-                            Select Case DirectCast(ACTFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).ACTFieldType
-                                Case FieldDataType.Currency
-                                    Me.Text = Convert.ToDecimal(value).ToString("c" + Me.DecimalDigits.ToString)
-                                Case FieldDataType.ExtendedFloat
-                                    Me.Text = Convert.ToDecimal(value).ToString("n" + Me.DecimalDigits.ToString)
-                                Case FieldDataType.Integer
-                                    Me.Text = Convert.ToSingle(value).ToString("n0")
-                                Case Else
-                                    'Catch the issue when the text is longer than the max length and u get an error
-                                    'The changes made here are like change in the value length.
-                                    If value.Length > MaxLength And MaxLength <> 0 Then
-                                        Me.Text = value.Substring(0, MaxLength)
-                                    Else
-                                        Me.Text = value
-                                    End If
-                            End Select
                         End If
                     ElseIf TypeOf value Is Integer Or TypeOf value Is Decimal Then
                         Me.Text = value
