@@ -35,18 +35,6 @@ Public Class ACTMenusStyles
         ''' Also disposes the icon given to the constructor or the Icon setter, so that icon must
         ''' not be shared with another item.
         ''' </summary>
-        Public Overloads Sub Dispose()
-
-            Me.m_Font.Dispose()
-            Me.m_Font = Nothing
-            If Me.m_Icon IsNot Nothing Then
-                Me.m_Icon.Dispose()
-            End If
-            Me.m_Icon = Nothing
-            MyBase.Dispose()
-
-        End Sub
-
         Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then
                 If Me.m_Font IsNot Nothing Then
@@ -266,13 +254,6 @@ Public Class ACTMenusStyles
             MyBase.New("-")
             Me.OwnerDraw = True
         End Sub
-        Public Overloads Sub Dispose()
-            'dispose objects
-            Me.m_Font.Dispose()
-            Me.m_Font = Nothing
-            MyBase.Dispose()
-        End Sub
-
         Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing AndAlso Me.m_Font IsNot Nothing Then
                 Me.m_Font.Dispose()

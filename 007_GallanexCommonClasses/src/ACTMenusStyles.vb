@@ -29,16 +29,6 @@ Public Class ACTMenusStyles
             m_Icon = icon
         End Sub
 
-        Public Overloads Sub Dispose()
-            m_Font.Dispose()
-            m_Font = Nothing
-            If m_Icon IsNot Nothing Then
-                m_Icon.Dispose()
-            End If
-            m_Icon = Nothing
-            MyBase.Dispose()
-        End Sub
-
         Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then
                 If m_Font IsNot Nothing Then
@@ -270,12 +260,6 @@ Public Class ACTMenusStyles
             MyBase.New("-")
             Me.OwnerDraw = True
             m_Font = New Font("Microsoft Sans Serif", 8.0!)
-        End Sub
-
-        Public Overloads Sub Dispose()
-            m_Font.Dispose()
-            m_Font = Nothing
-            MyBase.Dispose()
         End Sub
 
         Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
