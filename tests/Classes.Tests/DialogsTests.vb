@@ -197,4 +197,44 @@ Public Class DialogsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The define window's Copy Table link opens the copy dialog (frmDuplicateChild); a name it refuses ("Notes ...")
+    ''' is told to the user, and the dialog stays open for another name instead of closing with OK.
+    ''' </summary>
+    <Fact>
+    Sub CopyTableDialogStaysOpenAfterRefusingTheName()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Assert.NotNull(CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Dim Preferences As Preferences_Impact = NewPreferences(App)
+            Dim Messages As New List(Of String)
+            Dim Stage As Integer = 0
+            Dim OpenAfterRefusal As Boolean = False
+            WithHand(Sub() CustomSubEntity.OpenDefineEntityGallanex(App, App.ActFramework, "PROJECTS", Nothing, Nothing, Preferences),
+                     Sub(F)
+                         If TypeOf F Is frmDuplicateChild AndAlso Stage = 1 Then
+                             Stage = 2
+                             F.Controls.Find("txtDisplayName", True)(0).Text = "NotesCopy"
+                             F.BeginInvoke(New Action(Sub() CType(F.Controls.Find("btnOK", True)(0), Button).PerformClick()))
+                         ElseIf TypeOf F Is frmDuplicateChild AndAlso Stage = 2 AndAlso Messages.Count > 0 Then
+                             Stage = 3  ' the message is answered: look again on the next tick
+                         ElseIf TypeOf F Is frmDuplicateChild AndAlso Stage = 3 Then
+                             Stage = 4
+                             OpenAfterRefusal = True
+                             F.Close()
+                         ElseIf TypeOf F Is frmEntityDefine AndAlso Stage = 0 Then
+                             Stage = 1
+                             F.BeginInvoke(New Action(Sub() ClickLink(CType(F.Controls.Find("lnkCopyTable", True)(0), LinkLabel))))
+                         ElseIf TypeOf F Is frmEntityDefine AndAlso Stage >= 2 AndAlso Not Application.OpenForms.OfType(Of frmDuplicateChild).Any(Function(D) D.Visible) Then
+                             F.Close()
+                         End If
+                     End Sub, Messages)
+
+            Assert.Contains(Messages, Function(M) M.Contains("Please remove 'Notes'"))
+            Assert.True(OpenAfterRefusal)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
