@@ -396,6 +396,9 @@ Namespace CustomControls
             Set(value As BindingSource)
                 ' The handler is removed before it is added, so assigning the same source again
                 ' never makes EntityChanged run twice per change.
+                If _EntityBindingSource IsNot Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
@@ -646,6 +649,8 @@ Namespace CustomControls
         Private Sub lblLinkLabel_GotFocus(ByVal sender As Object, ByVal e As EventArgs)
             If Not bLinkClicked Then
                 Me.Focus()
+                bLinkClicked = False
+            Else
                 bLinkClicked = False
             End If
         End Sub
