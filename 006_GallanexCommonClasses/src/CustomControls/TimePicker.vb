@@ -122,9 +122,9 @@ Public Class CalendarMonthGallanex
             ' the calendar still takes input.
             _isEnabled = value
             If value = False Then
-                ' Parent must already be set here, since a disabled calendar takes its container's
-                ' background colour.
-                Me.BackColor = Me.Parent.BackColor
+                ' A disabled calendar takes its container's background colour, when it has a
+                ' container.
+                If Me.Parent IsNot Nothing Then Me.BackColor = Me.Parent.BackColor
             Else
                 ' Re-enabling always sets white rather than restoring whatever colour was there
                 ' before it was disabled.

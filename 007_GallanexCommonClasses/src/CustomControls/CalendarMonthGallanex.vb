@@ -111,9 +111,9 @@ Public Class CalendarMonthGallanex
         End Get
         Set(value As [Boolean])
             _isEnabled = value
-             ' Parent must already be set, or Parent.BackColor throws NullReferenceException. A
-             ' disabled control takes the parent's colour and an enabled one turns white.
-             If value = False Then Me.BackColor = Parent.BackColor Else Me.BackColor = System.Drawing.Color.White
+             ' A disabled control takes the parent's colour, when it has a parent, and an enabled
+             ' one turns white.
+             If value = False Then Me.BackColor = If(Parent IsNot Nothing, Parent.BackColor, Me.BackColor) Else Me.BackColor = System.Drawing.Color.White
             Invalidate()
 
         End Set
