@@ -27,10 +27,10 @@ Partial Public Class CustomSubEntity
 
     Public Shared Function GetCustomTableNamesFromSettingsZip(ByVal HostFramework As ACTFramework, ByVal PreferenceFolderShared As String, ByVal ZipFilePathAndName As String, ByVal Password As String) As ArrayList
 
+        ' A folder named from a random file name under the temp path keeps each call's
+        ' extracted files apart from other calls.
+        Dim TempFolder As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
         Try
-            ' A folder named from a random file name under the temp path keeps each call's
-            ' extracted files apart from other calls.
-            Dim TempFolder As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
             Call System.IO.Directory.CreateDirectory(TempFolder)
             Dim di As New System.IO.DirectoryInfo(TempFolder)
             Dim SessionArray As New System.Collections.ArrayList
@@ -57,6 +57,10 @@ Partial Public Class CustomSubEntity
             Return SessionArray
 
         Catch ex As Exception
+            Try
+                System.IO.Directory.Delete(TempFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 
@@ -69,8 +73,8 @@ Partial Public Class CustomSubEntity
 
     Public Shared Function GetFilesFromSettingsZip(ByVal HostFramework As ACTFramework, ByVal PreferenceFolderShared As String, ByVal ZipFilePathAndName As String, ByVal Password As String, ByVal Extension As String, ByVal LeaveOnDrive As Boolean) As ArrayList
 
+        Dim TempFolder As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
         Try
-            Dim TempFolder As String = System.IO.Path.GetTempPath() & Computer.JustFileNameNoExt(System.IO.Path.GetRandomFileName) & "\"
             Call System.IO.Directory.CreateDirectory(TempFolder)
             Dim di As New System.IO.DirectoryInfo(TempFolder)
             Dim FilesFoundArray As New ArrayList
@@ -94,6 +98,10 @@ Partial Public Class CustomSubEntity
             Return FilesFoundArray
 
         Catch ex As Exception
+            Try
+                System.IO.Directory.Delete(TempFolder, True)
+            Catch
+            End Try
             Throw ex
         End Try
 
