@@ -208,7 +208,7 @@ Partial Public Class CustomSubEntity
     Public Shared Function SubEntityItemDuplicate(ByRef HostFramework As Act.Framework.ActFramework, ByRef MasterSubEntityItem As CustomSubEntityGallanex, ByRef entitybindingsource As BindingSource, ByRef entitymanager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByRef PreferencesNetwork As Preferences_Impact, ByRef PreferencesEntity As Preferences_View, ByRef ShowDuplicatePattern As Boolean, ByRef RuntimeMode As Boolean) As CustomSubEntityGallanex
         Try
 
-            Dim DuplicateNumber As Integer = 10
+            Dim DuplicateNumber As Integer = 1
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
             Dim DuplicateItem As CustomSubEntityGallanex = Nothing
