@@ -131,6 +131,7 @@ Public Class CustomSubEntityGallanex
             Me.Update()
             Return True
         Catch ex As Exception
+            Throw
         End Try
         Return False
     End Function
