@@ -367,8 +367,8 @@ Public Class CustomSubEntityRelations
                 Dim xCalc1Open As Decimal = 0
                 Dim xCalc1Closed As Decimal = 0
 
-                Dim intCalc2Open As Integer = 0
-                Dim intCalc2Closed As Integer = 0
+                Dim intCalc2Open As Decimal = 0
+                Dim intCalc2Closed As Decimal = 0
 
                 Dim xCalc2Open As Integer = 0
                 Dim xCalc2Closed As Integer = 0
@@ -378,6 +378,7 @@ Public Class CustomSubEntityRelations
                 For Each objActivity As Activity In ActivityList
 
                     Dim activityExtendedValue As Decimal = 0
+                    activityExtendedValue = CDec(getActivityExtendedValue(HostFramework, EntityDataMode, "Activity Billable Increment", objActivity, EntityManagerExtended, EntityManagerRelation))
                     For Each objCustomSubEntity2 As ObjectNamed In ObjectNamed
                         If Not objCustomSubEntity2 Is Nothing Then
                             ' The ACTIVITYTYPES preference is compared as a whole string,
@@ -816,8 +817,8 @@ Public Class CustomSubEntityRelations
                 Dim xCalc1Open As Decimal = 0
                 Dim xCalc1Closed As Decimal = 0
 
-                Dim intCalc2Open As Integer = 0
-                Dim intCalc2Closed As Integer = 0
+                Dim intCalc2Open As Decimal = 0
+                Dim intCalc2Closed As Decimal = 0
 
                 Dim xCalc2Open As Integer = 0
                 Dim xCalc2Closed As Integer = 0
@@ -860,11 +861,8 @@ Public Class CustomSubEntityRelations
                         End Select
 
 
-                        ' intCalc2Closed is an Integer. Adding a Decimal gives a Decimal
-                        ' result, which is stored back with banker's rounding. Increments of
-                        ' 0.5 therefore round to 0 on every pass from an even total, so four
-                        ' such activities total 0, not 2. A single increment of 1.5 on a total
-                        ' of 0 stores 2.
+                        ' intCalc2Closed is a Decimal, so fractional increments such as 0.5
+                        ' are kept in the total.
                         intCalc2Closed = intCalc2Closed + decBillableIncrement
                         xCalc2Closed += 1
                     Else
@@ -887,9 +885,8 @@ Public Class CustomSubEntityRelations
                         If objActivity.StartTime < datActivitiesNextDate Then
                             datActivitiesNextDate = objActivity.StartTime
                         End If
-                        ' Open billable totals use the same Integer accumulation with banker's
-                        ' rounding as the closed totals above. Each addition is rounded before
-                        ' the next one, not only the final sum.
+                        ' Open billable totals use the same Decimal accumulation as the closed
+                        ' totals above.
                         intCalc2Open = intCalc2Open + decBillableIncrement
                         xCalc2Open += 1
                     End If
@@ -1174,9 +1171,9 @@ Public Class CustomSubEntityRelations
 
             Dim ItemField As MutableEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(FieldAlias, cEntityManagerExtended)
             If Not ItemField Is Nothing Then
-                ' Under VB's loose comparison, values such as an empty string compare equal to
-                ' Nothing. Such values are therefore written as Nothing.
-                If value = Nothing Then
+                ' A value that is Nothing clears the field. Any other value, including zero
+                ' or False, is written as given.
+                If value Is Nothing Then
                     ItemField.SetValue(SubEntityActivityExtended, Nothing)
                 Else
                     ItemField.SetValue(SubEntityActivityExtended, value)
@@ -1237,10 +1234,11 @@ Public Class CustomSubEntityRelations
                     Return Activities.GetActivityListByGuids(HostFramework, ChildEntityID, False)
 
 
-                ' "All" fetches with True, then counts the cleared activities and fetches
-                ' again by their IDs only.
+                ' "All" fetches with True and returns that list, which holds both open and
+                ' cleared activities.
                 Case GallanexEnumorators.ActivityStatusMode.All
                     Dim aal As ActivityList = Activities.GetActivityListByGuids(HostFramework, ChildEntityID, True)
+                    Return aal
 
                     Dim intClearedCount As Integer = 0
 
@@ -1250,9 +1248,7 @@ Public Class CustomSubEntityRelations
                         End If
                     Next
 
-                    ' When no fetched activity is cleared, the Select falls through and
-                    ' Nothing is returned. A status mode not listed above also returns
-                    ' Nothing.
+                    ' A status mode not listed above returns Nothing.
                     If intClearedCount > 0 Then
                         Dim ChildEntityID1 As Guid() = New Guid(intClearedCount - 1) {}
 
@@ -1898,7 +1894,7 @@ Public Class CustomSubEntityRelations
 
     ''' <summary>
     ''' Lets the user pick a project and re-links the activity to it. Returns True only when a
-    ''' link was made on OK. Any exception is logged and returns True.
+    ''' link was made on OK. Any exception is logged and returns False.
     ''' </summary>
     Public Shared Function TrackActivityIntoProject(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal EntityDataMode As GallanexEnumorators.EntityDataMode, _
                                                         ByVal Activity As Activity, ByVal EntityManagerProject As CustomSubEntityManager( _
@@ -1944,12 +1940,13 @@ Public Class CustomSubEntityRelations
 
             End If
 
+            frmPicker.Dispose()
             Return boolDialogCancel
 
         Catch ex As Exception
             LogError.Write(ex, "TrackActivityIntoProject")
         End Try
-        Return True
+        Return False
     End Function
 
     Public Shared Function UpdateActivityExtendedFields(ByVal HostFramework As ActFramework, ByVal Activity As Activity) As Boolean

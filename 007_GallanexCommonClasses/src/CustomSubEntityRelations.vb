@@ -291,8 +291,8 @@ Partial Public Class CustomSubEntityRelations
                 Dim intClosedActivitiesCount As Integer = 0
                 Dim intOPENActivitiesDuration As Integer = 0
                 Dim intClosedActivitiesDuration As Integer = 0
-                Dim COpenBillingIncrmentDuration As Integer = 0
-                Dim cClosedBillingIncrmentDuration As Integer = 0
+                Dim COpenBillingIncrmentDuration As Decimal = 0
+                Dim cClosedBillingIncrmentDuration As Decimal = 0
                 Dim CopenBillingIncrment As Integer = 0
                 Dim cClosedBillingIncrment As Integer = 0
                 Dim dtNextStart As DateTime = Nothing
@@ -442,7 +442,7 @@ Partial Public Class CustomSubEntityRelations
                 FieldDescriptor = GetFieldDescriptorByAlias("Activities Billable Duration Percentage", cEntityManagerParent)
                 If FieldDescriptor IsNot Nothing Then
 
-                    ' Same rule, applied to the rounded billable totals: 6 closed and 2 open
+                    ' Same rule, applied to the billable totals: 6 closed and 2 open
                     ' writes 0.75.
                     If COpenBillingIncrmentDuration <> 0 And cClosedBillingIncrmentDuration <> 0 Then
                         CType(FieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).SetValue(ProjectSubEntityGallanex, Convert.ToDecimal(cClosedBillingIncrmentDuration / (COpenBillingIncrmentDuration + cClosedBillingIncrmentDuration)))
@@ -547,11 +547,9 @@ Partial Public Class CustomSubEntityRelations
             Dim sf As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
             sf = GetFieldDescriptorByANYString(FieldAlias, cEntityManagerExtended)
             If sf IsNot Nothing Then
-                ' Under Option Strict Off this is a late-bound comparison in which Nothing
-                ' takes the default of the value's type. So 0, an empty string, False and
-                ' DateTime.MinValue all compare equal here and are stored as Nothing rather
-                ' than as themselves.
-                If value = Nothing Then
+                ' A value that is Nothing clears the field. Any other value, including zero
+                ' or False, is written as given.
+                If value Is Nothing Then
                     CType(sf, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).SetValue(SubEntityActivityExtended, Nothing)
                 Else
                     CType(sf, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).SetValue(SubEntityActivityExtended, value)

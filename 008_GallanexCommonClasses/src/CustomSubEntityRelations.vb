@@ -250,8 +250,8 @@ Partial Public Class CustomSubEntityRelations
                 Dim intActivityOpenCount As Integer = 0             'activity closed
                 Dim decActivityDurationClosedTotal As Decimal = 0
                 Dim decActivityDurationOpenTotal As Decimal = 0
-                Dim intActivityBillableDurationClosedTotal As Integer = 0
-                Dim intActivityBillableDurationOpenTotal As Integer = 0
+                Dim intActivityBillableDurationClosedTotal As Decimal = 0
+                Dim intActivityBillableDurationOpenTotal As Decimal = 0
                 Dim intActivityBillableCountClosedTotal As Integer = 0
                 Dim intActivityBillableCountOpenTotal As Integer = 0
 
@@ -282,7 +282,7 @@ Partial Public Class CustomSubEntityRelations
                             Case Classes.CustomControls.AttachedToActivity.CalcIncrements.Days
                                 decActivityDurationOpenTotal += Activity.DurationValue / 10000000 / 60 / 60 / 24
                         End Select
-                        intActivityBillableDurationOpenTotal = CInt(intActivityBillableDurationOpenTotal + intActivityBillableIncrement)
+                        intActivityBillableDurationOpenTotal = intActivityBillableDurationOpenTotal + intActivityBillableIncrement
                         intActivityBillableCountOpenTotal += 1
                     Else
                         intActivityClosedCount += 1
@@ -304,7 +304,7 @@ Partial Public Class CustomSubEntityRelations
                         If strDatetime = Nothing Then strDatetime = Activity.StartTime
                         If Activity.StartTime < strDatetime Then strDatetime = Activity.StartTime
 
-                        intActivityBillableDurationClosedTotal = CInt(intActivityBillableDurationClosedTotal + intActivityBillableIncrement)
+                        intActivityBillableDurationClosedTotal = intActivityBillableDurationClosedTotal + intActivityBillableIncrement
                         intActivityBillableCountClosedTotal += 1
                     End If
                 Next
@@ -621,8 +621,8 @@ Partial Public Class CustomSubEntityRelations
                     Dim decActivityDurationOpenTotal As Decimal = 0
                     Dim decActivityDurationClosedTotal As Decimal = 0
 
-                    Dim intActivityBillableDurationOpenTotal As Integer = 0
-                    Dim intActivityBillableDurationClosedTotal As Integer = 0
+                    Dim intActivityBillableDurationOpenTotal As Decimal = 0
+                    Dim intActivityBillableDurationClosedTotal As Decimal = 0
                     Dim intActivityBillableCountOpenTotal As Integer = 0
                     Dim intActivityBillableCountClosedTotal As Integer = 0
 
@@ -653,10 +653,8 @@ Partial Public Class CustomSubEntityRelations
                                 Case Classes.CustomControls.AttachedToActivity.CalcIncrements.Days
                                     decActivityDurationClosedTotal += itemActivity.DurationValue / 10000000 / 60 / 60 / 24
                             End Select
-                            ' The running total is rounded to Integer after each activity, so
-                            ' rounding errors build up. Example: increments of 1.5 and 1.5 give
-                            ' CInt(1.5) = 2, then CInt(3.5) = 4, not 3.
-                            intActivityBillableDurationClosedTotal = CInt(intActivityBillableDurationClosedTotal + intActivityBillableIncrement)
+                            ' The running total is a Decimal, so fractional increments are kept.
+                            intActivityBillableDurationClosedTotal = intActivityBillableDurationClosedTotal + intActivityBillableIncrement
                             intActivityBillableCountClosedTotal += 1
                         Else
                             intActivityOpenCount += 1
@@ -675,7 +673,7 @@ Partial Public Class CustomSubEntityRelations
                             If strDatetime = Nothing Then strDatetime = itemActivity.StartTime
                             If itemActivity.StartTime < strDatetime Then strDatetime = itemActivity.StartTime
 
-                            intActivityBillableDurationOpenTotal = CInt(intActivityBillableDurationOpenTotal + intActivityBillableIncrement)
+                            intActivityBillableDurationOpenTotal = intActivityBillableDurationOpenTotal + intActivityBillableIncrement
                             intActivityBillableCountOpenTotal += 1
 
                         End If
@@ -948,9 +946,9 @@ Partial Public Class CustomSubEntityRelations
             ' When the alias does not resolve, nothing is written, Update is skipped and the
             ' result is False.
             If fd IsNot Nothing Then
-                ' Late-bound comparison with Nothing is also True for 0 and for an empty string.
-                ' Those values are therefore stored as Nothing.
-                If value = Nothing Then
+                ' A value that is Nothing clears the field. Any other value, including zero
+                ' or False, is written as given.
+                If value Is Nothing Then
                     fd.SetValue(SubEntityActivityExtended, Nothing)
                 Else
                     fd.SetValue(SubEntityActivityExtended, value)
