@@ -28,7 +28,7 @@ Public Class DataSchema
         Dim dblVersion As Version = assyName.Version
         Try
             'File name to save as
-            Dim BackUpForm As New frmBackUpDatabase
+            Using BackUpForm As New frmBackUpDatabase
             ' Only the major version goes into the folder name, so every minor release proposes
             ' the same backup folder. The file name is the current database name with a fixed
             ' prefix and a .zip extension. The user may edit it in the dialog.
@@ -54,6 +54,7 @@ Public Class DataSchema
                 HostFramework.BackupDatabase(sBackupFile, passWord, Compress, New Act.Framework.SupplementalFiles.SupplementalFileManager.ProgressEventHandler(AddressOf DataSchema.BackupProgressBarUpdate), BackupType)
                 Return True
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "DataSchema:BackUpDatabase")
         End Try
@@ -91,7 +92,7 @@ Public Class DataSchema
                     ' When lPromptForBackup is False, the backup question is skipped and the
                     ' update starts directly.
                     If lPromptForBackup AndAlso MessageBox.Show("The toolkit needs to update the custom tables for new features." & vbCr & vbCr & " Do you want to do a backup your database first?", "Toolkit", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = System.Windows.Forms.DialogResult.Yes Then
-                        DataSchema.BackUpDatabase(HostFramework)
+                        If Not DataSchema.BackUpDatabase(HostFramework) Then Return False
                         MessageBox.Show("Backup completed.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                     ' Notifications are suspended before any field is created. AddRequiredFields
@@ -118,6 +119,7 @@ Public Class DataSchema
 
         Catch ex As Exception
             LogError.Write(ex, "AddRequiredFields:ACTAPP")
+            Return False
         End Try
         Return True
     End Function
@@ -197,7 +199,7 @@ Public Class DataSchema
                     HostFramework.Fields.RefreshSchema()
                 End If
             End If
-            If Not RequiredFieldsExists(cEntityManager) Then
+            If RequiredFieldsExists(cEntityManager) Then
                 If lDisplayMessage Then MessageBox.Show("The " & sEntityName & " table was updated and will be added to the layout.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return True
             Else
@@ -257,6 +259,7 @@ Public Class DataSchema
                             'make sure newName does not already exist.
                             If CustomSubEntity.GetCustomEntityDescriptor(HostFramework, stable) IsNot Nothing Then
                                 MessageBox.Show("View name of '" & stable & "' already exist! Can not add demo data to an existing custom table.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                Return False
                             End If
 
                             Dim saveCursor As Windows.Forms.Cursor = Windows.Forms.Cursor.Current
@@ -333,8 +336,7 @@ Public Class DataSchema
                                 End Try
                             End If
 
-                            ' When NewSubEntity returned Nothing, the table is looked up by name,
-                            ' so an existing table still gets the rows.
+                            ' When NewSubEntity returned Nothing, the table is looked up by name.
                             If Descriptor Is Nothing Then Descriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, stable)
                             Dim sub1Manager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = ACTAPP.ActFramework.CustomEntities.GetSubEntityManager(Of CustomSubEntityGallanex)(Descriptor)
                             ' This is declared as Object, so DataSource and AddNew are bound late

@@ -38,7 +38,7 @@ Public Class DataSchema
         End If
         v = m.GetName.Version
         Try
-            Dim frm As New frmBackUpDatabase
+            Using frm As New frmBackUpDatabase
             ' Only the major version goes into the default folder. For example, version 20.1 gives
             ' "...\ACT\ACT for Windows 20\Backup\GALLANEX <database>.zip". The user can edit this
             ' path before confirming.
@@ -58,6 +58,7 @@ Public Class DataSchema
                 CommonPlugin.ACTAPP.ActFramework.BackupDatabase(sFileName, sPassword, type, AddressOf BackupProgressBarUpdate, backupType)
                 Return True
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "DataSchema:BackUpDatabase")
         End Try
@@ -120,7 +121,7 @@ Public Class DataSchema
                 If ACTData.CanUserModifyDatabase(HostFramework) Then
                     If lPromptForBackup Then
                         If MessageBox.Show("The toolkit needs to update the custom tables for new features." & vbCr & vbCr & " Do you want to do a backup your database first?", "Toolkit", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = System.Windows.Forms.DialogResult.Yes Then
-                            DataSchema.BackUpDatabase()
+                            If Not DataSchema.BackUpDatabase() Then Return False
                             MessageBox.Show("Backup completed.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     End If
@@ -242,7 +243,7 @@ Public Class DataSchema
                         CommonPlugin.ACTFM.Fields.RefreshSchema()
                     End If
                 End If
-                If Not RequiredFieldsExists(cEntityManager) Then
+                If RequiredFieldsExists(cEntityManager) Then
                     If lDisplayMessage Then
                         MessageBox.Show("The " & sEntityName & " table was updated and will be added to the layout.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
@@ -326,6 +327,7 @@ Public Class DataSchema
                             Dim ceTesting As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, sTableName)
                             If Not ceTesting Is Nothing Then
                                 MessageBox.Show("View name of '" & sTableName & "' already exist! Can not add demo data to an existing custom table.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                Return False
                             End If
 
                             ' The wait cursor covers schema loading and table creation. The

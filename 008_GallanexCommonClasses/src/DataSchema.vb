@@ -62,7 +62,7 @@ Public Class DataSchema
 
         Try
 
-            Dim di As New frmBackUpDatabase
+            Using di As New frmBackUpDatabase
             ' Only the major version goes into the suggested path. For version 18.0 and database
             ' "Demo" the box shows "...\Documents\ACT\ACT for Windows 18\Backup\GALLANEX Demo.zip".
             ' The user can still edit it before clicking OK.
@@ -86,6 +86,7 @@ Public Class DataSchema
                     Return True 'show ok
 
                 End If
+            End Using
 
         Catch ee As Exception
             Gallanex.Common.Utilities.LogError.Write(ee, "DataSchema:BackUpDatabase")
@@ -148,7 +149,7 @@ Public Class DataSchema
                          & vbCr & " Do you want to do a backup your database first?", "Toolkit", MessageBoxButtons.YesNo, _
                                     MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
                             'backup the database
-                            BackUpDatabase(HostFramework)
+                            If Not BackUpDatabase(HostFramework) Then Return False
                             MessageBox.Show("Backup completed.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     End If
@@ -291,7 +292,7 @@ Public Class DataSchema
             End If
 
             bResult = RequiredFieldsExists(customSubEntityManager)
-            If bResult = False Then
+            If bResult Then
                 If lDisplayMessage Then
                     MessageBox.Show("The " & sEntityName & " table was updated and will be added to the layout.",
                            "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -380,6 +381,7 @@ Public Class DataSchema
                                     & "Can not add demo data to an existing custom table.",
                                  "Gallanex.UI.Impact.v5",
                                  MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                                Return False
                             End If
 
 
