@@ -50,9 +50,11 @@ Public Class DateTimePickerNullable
     <System.ComponentModel.Browsable(False)> Public Shadows Property Value() As Nullable(Of Date)
         Get
             If HasDate() Then
-                ' With an empty time list, the string ends in a space and parses as midnight of
-                ' the typed date.
-                Return Convert.ToDateTime(MaskedTextBox1.Text & " " & cboTime.Text)
+                ' With an empty time list, or one that does not parse, this is midnight of the
+                ' typed date.
+                Dim Result As Date
+                If Date.TryParse(MaskedTextBox1.Text & " " & cboTime.Text, Result) Then Return Result
+                Return Convert.ToDateTime(MaskedTextBox1.Text)
             Else
                 Return Nothing
             End If
@@ -230,7 +232,7 @@ Public Class DateTimePickerNullable
                 cboTime.Visible = True
                 cboTime.BringToFront()
             Else
-                If TypeOf Me Is DateTimePickerNullable Then
+                If Not TypeOf Me Is CalendarComboGallanex Then
                     ' The button is two pixels shorter than the time list, one border pixel at the
                     ' top and one at the bottom.
                     btnCal.Height = cboTime.Height - BorderThickness * 2
@@ -347,7 +349,7 @@ Public Class DateTimePickerNullable
             ' it. "330 PM" (6) becomes "3:30 PM" and "1130 PM" (7) becomes "11:30 PM".
             If cboTime.Text.ToUpper.IndexOf(":") = (-1) Then
                 If cboTime.Text.Length = 5 Then
-                    cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
+                    cboTime.Text = cboTime.Text.Substring(0, 2) & ":00" & cboTime.Text.Substring(2)
                 ElseIf cboTime.Text.Length = 6 Then
                     cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                 ElseIf cboTime.Text.Length = 7 Then
@@ -439,10 +441,11 @@ Public Class DateTimePickerNullable
         <System.Diagnostics.DebuggerNonUserCode()> _
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             Try
-                MyPicker.Dispose()
-                Label1.Dispose()
-                label2.Dispose()
-                MonthCalendar1.Dispose()
+                If disposing Then
+                    Label1.Dispose()
+                    label2.Dispose()
+                    MonthCalendar1.Dispose()
+                End If
             Finally
                 MyBase.Dispose(disposing)
             End Try

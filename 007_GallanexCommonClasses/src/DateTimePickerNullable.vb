@@ -80,12 +80,11 @@ Public Class DateTimePickerNullable
         <System.Diagnostics.DebuggerNonUserCode()> _
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             Try
-
-                MyPicker.Dispose()
-
-                Label1.Dispose()
-                label2.Dispose()
-                MonthCalendar1.Dispose()
+                If disposing Then
+                    Label1.Dispose()
+                    label2.Dispose()
+                    MonthCalendar1.Dispose()
+                End If
             Finally
                 MyBase.Dispose(disposing)
             End Try
@@ -208,8 +207,10 @@ Public Class DateTimePickerNullable
         Get
             If Me.HasDate Then
                 ' The date text and the time text are parsed together. An empty time gives
-                ' midnight. Time text that can't be parsed makes Convert.ToDateTime throw.
-                Return Convert.ToDateTime(MaskedTextBox1.Text & " " & cboTime.Text)
+                ' midnight, and so does time text that can't be parsed.
+                Dim Result As Date
+                If Date.TryParse(MaskedTextBox1.Text & " " & cboTime.Text, Result) Then Return Result
+                Return Convert.ToDateTime(MaskedTextBox1.Text)
             Else : Return Nothing
             End If
         End Get
@@ -467,7 +468,7 @@ Public Class DateTimePickerNullable
                 ' PM" splits after one digit, and a seven-character text like "1230 AM" splits
                 ' after two.
                 If cboTime.Text.Length = 5 Then
-                    cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
+                    cboTime.Text = cboTime.Text.Substring(0, 2) & ":00" & cboTime.Text.Substring(2)
                 ElseIf cboTime.Text.Length = 6 Then
                     cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                 ElseIf cboTime.Text.Length = 7 Then

@@ -75,9 +75,11 @@ Public Class DateTimePickerNullable
         End Set
         Get
             If Me.HasDate Then
-                ' The date and the time text must parse together, because HasDate checks only the
-                ' date part. An empty time gives midnight.
-                Return CDate(MaskedTextBox1.Text + " " + cboTime.Text)
+                ' HasDate checks only the date part. An empty time, or one that does not parse
+                ' with the date, gives midnight.
+                Dim Result As Date
+                If Date.TryParse(MaskedTextBox1.Text + " " + cboTime.Text, Result) Then Return Result
+                Return CDate(MaskedTextBox1.Text)
             Else
                 Return Nothing
             End If
@@ -327,7 +329,7 @@ Public Class DateTimePickerNullable
             ' means four digits ("1130 AM" becomes "11:30 AM").
             If cboTime.Text.ToUpper.IndexOf(":") = -1 Then
                 If cboTime.Text.Length = 5 Then
-                    cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
+                    cboTime.Text = cboTime.Text.Substring(0, 2) & ":00" & cboTime.Text.Substring(2)
                 ElseIf cboTime.Text.Length = 6 Then
                     cboTime.Text = cboTime.Text.Substring(0, 1) & ":" & cboTime.Text.Substring(1)
                 ElseIf cboTime.Text.Length = 7 Then
@@ -413,10 +415,11 @@ Public Class DateTimePickerNullable
         <System.Diagnostics.DebuggerNonUserCode()> _
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             Try
-                Me.MyPicker.Dispose()
-                Me.Label1.Dispose()
-                Me.label2.Dispose()
-                Me.MonthCalendar1.Dispose()
+                If disposing Then
+                    Me.Label1.Dispose()
+                    Me.label2.Dispose()
+                    Me.MonthCalendar1.Dispose()
+                End If
 
             Finally
                 MyBase.Dispose(disposing)
