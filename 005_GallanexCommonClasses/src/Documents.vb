@@ -110,9 +110,8 @@ Public Class Documents
 
     ''' <summary>
     ''' Always returns two fields, name then location, both tied to TBL_DOCUMENTS. With
-    ''' lShowColumnNames the display text also shows the bracketed column name. The two branches
-    ''' pass the third and fourth arguments in opposite order, so keep each pair consistent with its
-    ''' branch.
+    ''' lShowColumnNames the display text also shows the bracketed column name. Both branches
+    ''' pass the column name third and the display name fourth.
     ''' </summary>
     Public Shared Function GetDocumentMergeFields(ByVal lShowColumnNames As Boolean, ByVal ACTFM As ActFramework) As ArrayList
 
@@ -124,8 +123,8 @@ Public Class Documents
             ReturnArray.Add(New Objects.ObjectMergeField("DocumentName", "DocumentName [TBL_DOCUMENTS.DocumentColumnName]", "DocumentColumnName", "DocumentName", Nothing, "TBL_DOCUMENTS"))
             ReturnArray.Add(New Objects.ObjectMergeField("DocumentLocation", "DocumentLocation [TBL_DOCUMENTS.DocumentLocationColumnName]", "DocumentLocationColumnName", "DocumentLocation", Nothing, "TBL_DOCUMENTS"))
         Else
-            ReturnArray.Add(New Objects.ObjectMergeField("DocumentName", "DocumentName", "DocumentName", "DocumentColumnName", Nothing, "TBL_DOCUMENTS"))
-            ReturnArray.Add(New Objects.ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", Nothing, "TBL_DOCUMENTS"))
+            ReturnArray.Add(New Objects.ObjectMergeField("DocumentName", "DocumentName", "DocumentColumnName", "DocumentName", Nothing, "TBL_DOCUMENTS"))
+            ReturnArray.Add(New Objects.ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", "DocumentLocation", Nothing, "TBL_DOCUMENTS"))
         End If
 
         Return ReturnArray

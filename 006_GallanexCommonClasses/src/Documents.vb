@@ -103,8 +103,8 @@ Public Class Documents
             GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.String, "DOCUMENT", "AttachmentFileName", "AttachmentFileName", "Path", lVisible)
             ' The Path column becomes a button only when lVisible is true and a column with
             ' this key exists. Otherwise the step is skipped without error.
-            If (GridEx.RootTable.Columns("AttachmentFileName") IsNot Nothing And lVisible) Then
-                GridEx.RootTable.Columns("AttachmentFileName").ColumnType = Janus.Windows.GridEX.ColumnType.Button
+            If (GridEx.RootTable.Columns("DOCUMENT AttachmentFileName") IsNot Nothing And lVisible) Then
+                GridEx.RootTable.Columns("DOCUMENT AttachmentFileName").ColumnType = Janus.Windows.GridEX.ColumnType.Button
             End If
 
             ' Widths are set only for visible layouts and only for keys that already exist; a
@@ -184,10 +184,10 @@ Public Class Documents
 
         Else
 
-            ' Here the plain name is the label, and the third and fourth arguments are swapped
-            ' compared with the branch above.
-            _MergeFieldArray.Add(New ObjectMergeField("DocumentName", "DocumentName", "DocumentName", "DocumentColumnName", Nothing, "TBL_DOCUMENTS"))
-            _MergeFieldArray.Add(New ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", Nothing, "TBL_DOCUMENTS"))
+            ' Here the plain name is the label, and the third and fourth arguments follow the
+            ' same order as the branch above.
+            _MergeFieldArray.Add(New ObjectMergeField("DocumentName", "DocumentName", "DocumentColumnName", "DocumentName", Nothing, "TBL_DOCUMENTS"))
+            _MergeFieldArray.Add(New ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", "DocumentLocation", Nothing, "TBL_DOCUMENTS"))
 
         End If
 

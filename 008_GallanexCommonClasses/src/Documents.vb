@@ -22,8 +22,8 @@ Public Class Documents
 
         Dim FieldsList As Object = New ArrayList
 
-        ' With column names shown, the display text adds [table.column] and the third and
-        ' fourth constructor arguments swap relative to the Else branch.
+        ' With column names shown, the display text adds [table.column]; both branches pass the
+        ' column name third and the display name fourth.
         If lShowColumnNames Then
 
             FieldsList.Add(New ObjectMergeField("DocumentName", "DocumentName [TBL_DOCUMENTS.DocumentColumnName]", "DocumentColumnName", "DocumentName", Nothing, "TBL_DOCUMENTS"))
@@ -32,10 +32,10 @@ Public Class Documents
             FieldsList.Add(New ObjectMergeField("DocumentLocation", "DocumentLocation [TBL_DOCUMENTS.DocumentLocationColumnName]", "DocumentLocationColumnName", "DocumentLocation", Nothing, "TBL_DOCUMENTS"))
 
         Else
-            FieldsList.Add(New ObjectMergeField("DocumentName", "DocumentName", "DocumentName", "DocumentColumnName", Nothing, "TBL_DOCUMENTS"))
+            FieldsList.Add(New ObjectMergeField("DocumentName", "DocumentName", "DocumentColumnName", "DocumentName", Nothing, "TBL_DOCUMENTS"))
 
 
-            FieldsList.Add(New ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", Nothing, "TBL_DOCUMENTS"))
+            FieldsList.Add(New ObjectMergeField("DocumentLocation", "DocumentLocation", "DocumentLocationColumnName", "DocumentLocation", Nothing, "TBL_DOCUMENTS"))
 
         End If
 
