@@ -73,6 +73,7 @@ Public Class EditorInvoke
         If objOpenFiles.ShowDialog = Windows.Forms.DialogResult.OK Then
             txtLocation.Text = Utilities.Computer.JustFileNameNoExt(objOpenFiles.FileName)
         End If
+        objOpenFiles.Dispose()
     End Sub
 #End Region
 
