@@ -52,9 +52,15 @@ Public Class FormHelpers
         ' Exactly 30 counts as rolled up. Errors are not caught here.
         If sender.Height = 30 Then
             sender.Opacity = 1
-            sender.Height = sender.Tempheight
+            If sender.isDocked = True Then
+                sender.Height = 140
+            Else
+                sender.Height = sender.Tempheight
+            End If
         Else
-            sender.Tempheight = sender.Height
+            If sender.isDocked = False Then
+                sender.Tempheight = sender.Height
+            End If
             sender.Opacity = 0.5
             sender.Height = 30
             sender.Refresh()
