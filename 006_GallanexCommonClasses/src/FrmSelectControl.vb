@@ -55,8 +55,8 @@ Partial Public Class FrmSelectControl
             ElseIf Not SourceCtrl Is Nothing Then
                 ProcessAllControls(SourceCtrl)
             Else
-                ' Index 1 is the Controls tab.
-                TabControl1.SelectedIndex = 1
+                ' Index 0 is the Fields tab.
+                TabControl1.SelectedIndex = 0
             End If
 
             PopulateFields(TableName)
