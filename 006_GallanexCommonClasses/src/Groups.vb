@@ -60,8 +60,8 @@ Public Class Groups
 			' SetCurrentGroupList fails here, not at compile time. Any failure is rethrown to the
 			' caller. The call replaces the group list the user currently has selected.
 			Call CallByName(HostApplication.ApplicationState, "SetCurrentGroupList", CallType.Method, groupList, _
-				New Act.UI.UILookupManager.SimpleContactQuery(Nothing, Act.UI.UILookupManager.SimpleContactQuery.ContactQueryType.All), _
-				False)
+				currentGroupQuery, _
+				isAllContacts)
 			Return True
 		Catch ex As Exception
 			Throw ex
@@ -119,9 +119,9 @@ Public Class Groups
 				Dim cContactList As Act.Framework.Contacts.ContactList = HostFramework.Contacts.GetContacts(Nothing)
 
 				Dim arrNewContactIDs() As System.Guid
-				' The size comes from the two counts. With 100 contacts and 10 collected IDs, the
-				' upper bound is 100 - 9 = 91, giving 92 slots.
-				ReDim arrNewContactIDs(cContactList.Count - (arrSelectContactIDs.Length - 1))
+				' The size comes from the contact count. With 100 contacts the upper bound is 100,
+				' giving 101 slots.
+				ReDim arrNewContactIDs(cContactList.Count)
 
 				Dim iCompareID As Integer = 0
 				For Each cContact As Act.Framework.Contacts.Contact In cContactList
@@ -227,7 +227,7 @@ Public Class Groups
 	Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
 		Try
 
-			Dim conOleDB As New System.Data.OleDb.OleDbConnection
+			Using conOleDB As New System.Data.OleDb.OleDbConnection
 			Dim cmdOleDB As New System.Data.OleDb.OleDbCommand
 			Dim dtGridData As DataTable
 			Dim dtr As OleDb.OleDbDataReader
@@ -265,6 +265,7 @@ Public Class Groups
 			conOleDB.Close()
 
 			Return cNewTable
+			End Using
 		Catch ex As Exception
 			Throw ex
 		Finally
@@ -313,7 +314,7 @@ Public Class Groups
 							Using cMemoryStream As New System.IO.MemoryStream
 								' Images are stored in the row as BMP bytes.
 								cField.GetValue(Group).Save(cMemoryStream, Drawing.Imaging.ImageFormat.Bmp)
-								cRow(TablePrefix & cField.ColumnName) = cMemoryStream.GetBuffer
+								cRow(TablePrefix & cField.ColumnName) = cMemoryStream.ToArray
 							End Using
 						Case Else
 							If cRow.Table.Columns(TablePrefix & cField.ColumnName) Is Nothing = False Then
@@ -415,7 +416,7 @@ Public Class Groups
 					Case Else
 				End Select
 
-				cGroupFieldDescriptor = GetGroupFieldDescriptorByDisplayName(HostFramework, sFieldName)
+				If cGroupFieldDescriptor Is Nothing Then cGroupFieldDescriptor = GetGroupFieldDescriptorByDisplayName(HostFramework, sFieldName)
 				If cGroupFieldDescriptor Is Nothing = False Then Return cGroupFieldDescriptor
 				If cGroupFieldDescriptor Is Nothing = False Then
 					Return cGroupFieldDescriptor
@@ -521,7 +522,7 @@ Public Class Groups
 
 		Dim arFieldDescriptorCollection As Object = HostFramework.Groups.GetFieldDescriptors
 		For Each cGroupFieldDescriptor In arFieldDescriptorCollection
-			If sDisplayName.ToUpper = cGroupFieldDescriptor.DisplayName.ToUpper Then
+			If cGroupFieldDescriptor.DisplayName Is Nothing = False AndAlso sDisplayName.ToUpper = cGroupFieldDescriptor.DisplayName.ToUpper Then
 				Return cGroupFieldDescriptor
 			End If
 		Next
@@ -674,7 +675,7 @@ Public Class Groups
 						If dDateTime = Nothing Then
 							sReturnString = ""
 						Else
-							sReturnString = dDateTime.ToUniversalTime
+							sReturnString = CStr(dDateTime)
 						End If
 					Catch
 					End Try
@@ -739,11 +740,11 @@ Public Class Groups
 
 				Case Act.Framework.Database.FieldDataType.money
 					Try
-						iIntField = cGroupFieldDescriptor.GetValue(CurrentGroup)
-						If iIntField = Nothing Then
+						dDecField = cGroupFieldDescriptor.GetValue(CurrentGroup)
+						If dDecField = Nothing Then
 							sReturnString = ""
 						Else
-							sReturnString = iIntField.ToString("c")
+							sReturnString = dDecField.ToString("c")
 						End If
 					Catch
 					End Try
@@ -821,7 +822,9 @@ Public Class Groups
 			' too. It is checked again afterwards because the conversion can itself yield an empty
 			' string.
 			If sReturnString = String.Empty Then sReturnString = sEmptyReturnStringValue
-			sReturnString = Gallanex.Common.Classes.RTF.ConvertMEMOtoASC(sReturnString, New System.Windows.Forms.RichTextBox)
+			Using cRTFBox As New System.Windows.Forms.RichTextBox
+				sReturnString = Gallanex.Common.Classes.RTF.ConvertMEMOtoASC(sReturnString, cRTFBox)
+			End Using
 			If sReturnString = String.Empty Then sReturnString = sEmptyReturnStringValue
 			Return sReturnString
 

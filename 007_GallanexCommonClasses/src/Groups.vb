@@ -28,7 +28,7 @@ Public Class Groups
         Try
 
             'Get the SQL Command
-            Dim cConnection As OleDbConnection = New OleDbConnection()
+            Using cConnection As OleDbConnection = New OleDbConnection()
             Dim cCommand As OleDbCommand = New OleDbCommand()
             cConnection.ConnectionString = CurrentConnectionString
             cConnection.Open()
@@ -60,6 +60,7 @@ Public Class Groups
             reader.Close()
             cConnection.Close()
             Return dt
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -101,9 +102,9 @@ Public Class Groups
                         ElseIf FieldDataType = CType(14, Database.FieldDataType) Then
                             Using cMemoryStream As New System.IO.MemoryStream()
                                 ' The value is saved as a bitmap into memory, and the stream's
-                                ' buffer is stored in the row column.
+                                ' bytes are stored in the row column.
                                 cField.GetValue(Group).Save(cMemoryStream, System.Drawing.Imaging.ImageFormat.Bmp)
-                                cRow.Item(TablePrefix & cField.ColumnName) = cMemoryStream.GetBuffer()
+                                cRow.Item(TablePrefix & cField.ColumnName) = cMemoryStream.ToArray()
                             End Using
 
                         Else
@@ -251,7 +252,7 @@ Public Class Groups
     ''' </summary>
     Public Shared Function GetGroupFieldDescriptorByDisplayName(ByVal HostFramework As Act.Framework.ActFramework, ByVal sDisplayName As String) As GroupFieldDescriptor
         For Each cFieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors
-            If sDisplayName.ToUpper = cFieldDescriptor.DisplayName.ToUpper Then
+            If Not cFieldDescriptor.DisplayName Is Nothing AndAlso sDisplayName.ToUpper = cFieldDescriptor.DisplayName.ToUpper Then
                 Return cFieldDescriptor
             End If
         Next
@@ -423,10 +424,8 @@ Public Class Groups
                         If oDateTime = New Date Then
                             sTmp = ""
                         Else
-                            ' ToUniversalTime treats a Local or Unspecified value as local time
-                            ' before converting. CStr then formats the result with the current
-                            ' culture.
-                            sTmp = CStr(oDateTime.ToUniversalTime)
+                            ' CStr formats the stored value with the current culture.
+                            sTmp = CStr(oDateTime)
                         End If
 
                     Catch
@@ -525,14 +524,14 @@ Public Class Groups
                     ' CURRENCY
                     '----------------------------------------
                     Try
-                        oInt = CType(cField.GetValue(CurrentGroup), Integer)
+                        Dim oDecimal As Decimal = CType(cField.GetValue(CurrentGroup), Decimal)
 
-                        If oInt = 0 Then
+                        If oDecimal = 0 Then
                             sTmp = ""
                         Else
                             ' The "c" format uses the current culture, e.g. 1500 gives "$1,500.00"
                             ' under en-US.
-                            sTmp = oInt.ToString("c")
+                            sTmp = oDecimal.ToString("c")
                         End If
 
                     Catch
@@ -654,9 +653,10 @@ Public Class Groups
             ' needs at least 5 characters.
             If sTmp.Length >= 5 Then
                 If sTmp.Substring(0, 5) = "{\rtf" Then
-                    Dim RTFBox As New System.Windows.Forms.RichTextBox()
-                    RTFBox.Rtf = sTmp
-                    sTmp = RTFBox.Text
+                    Using RTFBox As New System.Windows.Forms.RichTextBox()
+                        RTFBox.Rtf = sTmp
+                        sTmp = RTFBox.Text
+                    End Using
 
                 Else
                     sTmp = sTmp

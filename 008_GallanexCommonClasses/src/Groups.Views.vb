@@ -42,9 +42,9 @@ Partial Public Class Groups
             If lReverseLookup = False Then
                 Return (Contacts.GetContactListByIDs(HostFramework, Nothing, aContactKeys))
             Else
-                ' The upper bound is the total contact count minus the number of collected
-                ' keys plus one. For example, 100 contacts and 10 keys give indices 0 to 91.
-                Dim aReverseContactKeys(HostFramework.Contacts.GetContacts(Nothing).Count - (aContactKeys.Length - 1)) As Guid
+                ' The upper bound is the total contact count. For example, 100 contacts give
+                ' indices 0 to 100.
+                Dim aReverseContactKeys(HostFramework.Contacts.GetContacts(Nothing).Count) As Guid
                 Dim intReverseContactKeyCount As Integer = 0
                 'Now filter everything in the array out.
                 For Each cCon As Act.Framework.Contacts.Contact In HostFramework.Contacts.GetContacts(Nothing)

@@ -46,9 +46,9 @@ Public Class Groups
             If lReverseLookup = False Then
                 Return (Contacts.GetContactListByIDs(HostFramework, Nothing, aContactKeys))
             Else
-                ' The upper bound is the total contact count minus the number of collected
-                ' keys plus one. For example, 100 contacts and 10 keys give indices 0 to 91.
-                Dim aReverseContactKeys(HostFramework.Contacts.GetContacts(Nothing).Count - (aContactKeys.Length - 1)) As Guid
+                ' The upper bound is the total contact count. For example, 100 contacts give
+                ' indices 0 to 100.
+                Dim aReverseContactKeys(HostFramework.Contacts.GetContacts(Nothing).Count) As Guid
                 Dim intReverseContactKeyCount As Integer = 0
                 'Now filter everything in the array out.
                 For Each cCon As Act.Framework.Contacts.Contact In HostFramework.Contacts.GetContacts(Nothing)
@@ -130,7 +130,7 @@ Public Class Groups
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
         Try
-            Dim conActDB As New OleDb.OleDbConnection
+            Using conActDB As New OleDb.OleDbConnection
             Dim cmdActDb As New OleDb.OleDbCommand
             conActDB.ConnectionString = CurrentConnectionString
             conActDB.Open()
@@ -163,6 +163,7 @@ Public Class Groups
             myReader.Close()
             conActDB.Close()
             Return cTable
+            End Using
         Catch ex As Exception
             Throw ex
         Finally
@@ -194,7 +195,7 @@ Public Class Groups
                                 Using c As New MemoryStream
                                     ' Pictures are stored as BMP-encoded bytes in the row.
                                     cFD.GetValue(Group).Save(c, System.Drawing.Imaging.ImageFormat.Bmp)
-                                    cRow(TablePrefix & cFD.ColumnName) = c.GetBuffer
+                                    cRow(TablePrefix & cFD.ColumnName) = c.ToArray
                                 End Using
                             Case Else
                                 ' Fields without a matching column in the row are skipped
@@ -348,7 +349,7 @@ Public Class Groups
     End Function
     Public Shared Function GetGroupFieldDescriptorByDisplayName(ByVal HostFramework As ActFramework, ByVal sDisplayName As String) As Act.Framework.Groups.GroupFieldDescriptor
         For Each cFD As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors
-            If sDisplayName.ToUpper = cFD.DisplayName.ToUpper Then
+            If cFD.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = cFD.DisplayName.ToUpper Then
                 Return cFD
             End If
         Next
@@ -479,7 +480,7 @@ Public Class Groups
                         If dtDateValue = Nothing Then
                             returnValue = ""
                         Else
-                            returnValue = dtDateValue.ToUniversalTime
+                            returnValue = dtDateValue
                         End If
                     Catch
 
@@ -548,13 +549,13 @@ Public Class Groups
                     End Try
                 Case Act.Framework.Database.FieldDataType.Currency
                     Try
-                        iIntValue = CType(cFD.GetValue(CurrentGroup), Integer)
-                        If iIntValue = Nothing Then
+                        Dim dDecValue As Decimal = CType(cFD.GetValue(CurrentGroup), Decimal)
+                        If dDecValue = Nothing Then
                             returnValue = ""
                         Else
                             ' The "c" format uses the currency symbol and separators of the
                             ' current culture.
-                            returnValue = iIntValue.ToString("c")
+                            returnValue = dDecValue.ToString("c")
                         End If
                     Catch
 
@@ -643,9 +644,10 @@ Public Class Groups
                 If returnValue.StartsWith("{\rtf") Then
                     ' The RichTextBox parses the RTF, and its Text property holds only the
                     ' plain content.
-                    Dim rtfBox As New System.Windows.Forms.RichTextBox
-                    rtfBox.Rtf = returnValue
-                    returnValue = rtfBox.Text
+                    Using rtfBox As New System.Windows.Forms.RichTextBox
+                        rtfBox.Rtf = returnValue
+                        returnValue = rtfBox.Text
+                    End Using
 
                 Else
                     returnValue = returnValue
