@@ -24,6 +24,7 @@ Public Class Histories
                 ' example, two IDs give "HISTORYID = 'a' OR  HISTORYID = 'b'".
                 sqlCmd += IIf(sqlCmd <> "", " OR ", "") + " CONTACT_HISTORY.HISTORYID = '" + loopGuid.ToString() + "'"
             Next
+            If sqlCmd = "" Then sqlCmd = " 1 = 0"
             sqlCmd = "SELECT CONTACT_HISTORY.CONTACTID FROM CONTACT_HISTORY WHERE " + sqlCmd
             Dim ds As DataSet = Gallanex.Common.Data.SQL.getSQLDataSet(HostFramework, DEFAULT_DATA_MODE, sqlCmd)
 
@@ -141,6 +142,7 @@ Public Class Histories
 
                     Dim oList As Framework.Histories.HistoryList = HostFramework.Histories.GetHistories(UserSortClause, UserFilterCriteria)
                     Dim liIndex As Integer = oList.IndexOfKey(HistoryGuid)
+                    If liIndex < 0 Then Return Nothing
                     Return oList.Item(liIndex)
                 End If
             End If
@@ -467,7 +469,7 @@ Public Class Histories
                         Dim tableName As String = sFieldName.Substring(0, sFieldName.IndexOf("."))
                         Dim columnName As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
 
-                        If oDesc Is Nothing Then oDesc = Histories.GetHistoryFieldDescriptorByColumnName(HostFramework, sFieldName)
+                        If oDesc Is Nothing Then oDesc = Histories.GetHistoryFieldDescriptorByColumnName(HostFramework, columnName)
 
                     End If
                 Catch ex As Exception

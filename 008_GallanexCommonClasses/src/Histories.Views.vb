@@ -22,6 +22,7 @@ Partial Public Class Histories
                 ' example, two IDs give "HISTORYID = 'a' OR  HISTORYID = 'b'".
                 sqlCmd += IIf(sqlCmd <> "", " OR ", "") + " CONTACT_HISTORY.HISTORYID = '" + loopGuid.ToString() + "'"
             Next
+            If sqlCmd = "" Then sqlCmd = " 1 = 0"
             sqlCmd = "SELECT CONTACT_HISTORY.CONTACTID FROM CONTACT_HISTORY WHERE " + sqlCmd
             Dim ds As DataSet = Gallanex.Common.Data.SQL.getSQLDataSet(HostFramework, DEFAULT_DATA_MODE, sqlCmd)
 
