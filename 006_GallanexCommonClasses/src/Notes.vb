@@ -35,10 +35,14 @@ Public Class Notes
             Dim sSelect As String = String.Empty
 
             ' Joins the IDs with OR. For IDs a and b the clause reads " CONTACT_NOTE.NOTEID =
-            ' 'a' OR  CONTACT_NOTE.NOTEID = 'b'". An empty array leaves nothing after WHERE.
+            ' 'a' OR  CONTACT_NOTE.NOTEID = 'b'". An empty array gives a clause that matches no row.
             For Each C As Guid In ContactUserIDs
                 sSelect &= IIf(sSelect <> "", " OR ", "") & " CONTACT_NOTE.NOTEID = '" & C.ToString & "'"
             Next
+
+            If sSelect = "" Then
+                sSelect = " 1 = 0"
+            End If
 
             sSelect = "SELECT CONTACT_NOTE.CONTACTID FROM CONTACT_NOTE WHERE " & sSelect
 
@@ -61,7 +65,7 @@ Public Class Notes
 
             Next
 
-            Return Contacts.GetContactListByIDs(HostFramework, Nothing, GuidArray)
+            Return Contacts.GetContactListByIDs(HostFramework, SortCriteria, GuidArray)
 
         Catch ex As Exception
             Throw ex
@@ -121,10 +125,10 @@ Public Class Notes
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
 
+        Dim CN As New OleDbConnection
+        Dim ReaderSchemaLookup As OleDbDataReader = Nothing
         Try
-            Dim CN As New OleDbConnection
             Dim Cmd As New OleDbCommand
-            Dim ReaderSchemaLookup As OleDbDataReader
             Dim DTSchemaLookup As DataTable
 
             CN.ConnectionString = CurrentConnectionString
@@ -171,7 +175,8 @@ Public Class Notes
         Catch ex As Exception
             Throw ex
         Finally
-
+            If ReaderSchemaLookup IsNot Nothing Then ReaderSchemaLookup.Close()
+            CN.Close()
         End Try
 
     End Function
@@ -480,11 +485,11 @@ Public Class Notes
 
     ''' <summary>
     ''' Case-insensitive, and the first match wins. A descriptor whose DisplayName is Nothing
-    ''' throws on ToUpper.
+    ''' is skipped.
     ''' </summary>
     Public Shared Function GetNoteFieldDescriptorByDisplayName(ByVal HostFramework As ActFramework, ByVal sDisplayName As String) As Act.Framework.Notes.NoteFieldDescriptor
         For Each oFD As Act.Framework.Notes.NoteFieldDescriptor In HostFramework.Notes.GetFieldDescriptors()
-            If sDisplayName.ToUpper = oFD.DisplayName.ToUpper Then
+            If oFD.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = oFD.DisplayName.ToUpper Then
                 Return oFD
             End If
         Next

@@ -302,7 +302,7 @@ Public Class Notes
     For Each oNoteFieldDescriptor As NoteFieldDescriptor In HostFramework.Notes.GetFieldDescriptors
       ' The match ignores case because both sides are upper-cased with the current culture. The
       ' first descriptor that matches wins.
-      If sDisplayName.ToUpper = oNoteFieldDescriptor.DisplayName.ToUpper Then
+      If oNoteFieldDescriptor.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = oNoteFieldDescriptor.DisplayName.ToUpper Then
         Return oNoteFieldDescriptor
       End If
     Next

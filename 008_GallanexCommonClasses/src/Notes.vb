@@ -423,7 +423,7 @@ Public Class Notes
         'loop through the fields
         For iCount = 0 To lFields.Length - 1
             lFieldDescriptor = lFields(iCount)
-            If sDisplayName.ToUpper = lFieldDescriptor.DisplayName.ToUpper Then
+            If lFieldDescriptor.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = lFieldDescriptor.DisplayName.ToUpper Then
                 Return lFieldDescriptor
             End If
         Next
