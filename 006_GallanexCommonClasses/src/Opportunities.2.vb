@@ -16,12 +16,12 @@ Partial Public Class Opportunities
     ''' null and auto-increment flags of the database table. It never holds rows.
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As System.Data.DataTable
+        Dim dbReqest As New System.Data.OleDb.OleDbConnection
+        Dim rdr As System.Data.OleDb.OleDbDataReader = Nothing
         Try
 
-            Dim dbReqest As New System.Data.OleDb.OleDbConnection
             Dim dbComm As New System.Data.OleDb.OleDbCommand
             Dim dt As DataTable
-            Dim rdr As System.Data.OleDb.OleDbDataReader
 
             dbReqest.ConnectionString = CurrentConnectionString
             dbReqest.Open()
@@ -57,6 +57,8 @@ Partial Public Class Opportunities
         Catch ex As Exception
             Throw ex
         Finally
+            If rdr IsNot Nothing Then rdr.Close()
+            dbReqest.Close()
         End Try
     End Function
 
@@ -242,6 +244,7 @@ Partial Public Class Opportunities
                     opp.Update()
                 Next
             End If
+            DlgUsers.Dispose()
 
         Catch ex As Exception
             Throw ex
@@ -361,7 +364,7 @@ Partial Public Class Opportunities
         Try
 
             Dim cnt As Act.Framework.Contacts.Contact
-            Dim arCont(cOpportunity.GetContacts.Count) As System.Guid
+            Dim arCont(cOpportunity.GetContacts.Count - 1) As System.Guid
             Dim i As Integer = 0
             For Each cnt In cOpportunity.GetContacts
                 arCont(i) = cnt.ID
@@ -375,6 +378,7 @@ Partial Public Class Opportunities
             End If
 
 
+            If CL.Count = 0 Then Return Nothing
             Return CL.Item(0)
 
 
@@ -418,7 +422,7 @@ Partial Public Class Opportunities
         Try
 
             Dim cContacts As ContactList = GetOpportunityContacts(HostApplication, HostFramework, cOpportunity, False)
-            Dim arCont(cOpportunity.GetContacts.Count) As System.Guid
+            Dim arCont(cContacts.Count - 1) As System.Guid
             Dim i As Integer = 0
             For Each C As Contact In cContacts
                 arCont(i) = C.CompanyID

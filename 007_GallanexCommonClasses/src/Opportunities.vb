@@ -201,6 +201,7 @@ Partial Public Class Opportunities
                     opp.Update()
                 Next
             End If
+            cfrmUser.Dispose()
         Catch ex As Exception
             Throw ex
         End Try
@@ -308,7 +309,7 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Function GetOpportunityContact(ByVal HostFramework As Act.Framework.ActFramework, ByVal cOpportunity As Act.Framework.Opportunities.Opportunity, ByVal SetCurrent As Boolean) As Act.Framework.Contacts.Contact
         Try
-            Dim cIDs(cOpportunity.GetContacts(Nothing).Count) As System.Guid
+            Dim cIDs(cOpportunity.GetContacts(Nothing).Count - 1) As System.Guid
             Dim cX As Integer = 0
             For Each cnt As Act.Framework.Contacts.Contact In cOpportunity.GetContacts(Nothing)
                 cIDs(cX) = cnt.ID
@@ -322,6 +323,7 @@ Partial Public Class Opportunities
                     CommonPlugin.ACTAPP.UIContactManager.ShowListView()
                 End If
             End If
+            If cContactList.Count = 0 Then Return Nothing
             Return cContactList(0)
         Catch ex As Exception
             Throw ex
@@ -373,7 +375,7 @@ Partial Public Class Opportunities
             ' companies are shown.
             Dim cContactList As Act.Framework.Contacts.ContactList = GetOpportunityContacts(HostFramework, cOpportunity, False)
 
-            Dim cIDs(cOpportunity.GetContacts(Nothing).Count) As System.Guid
+            Dim cIDs(cContactList.Count - 1) As System.Guid
             Dim cX As Integer = 0
             For Each cnt As Act.Framework.Contacts.Contact In cContactList
                 cIDs(cX) = cnt.CompanyID

@@ -67,6 +67,7 @@ Partial Public Class Opportunities
                     o.Update()
                 Next
             End If
+            tempform.Dispose()
         Catch ex As Exception
             Throw (ex)
         End Try
@@ -177,9 +178,8 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Function GetOpportunityContact(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal cOpportunity As Opportunity, ByVal SetCurrent As Boolean) As Contact
         Try
-            ' A VB array bound is the upper index, so this has Count + 1 slots, and the last slot
-            ' keeps its default value.
-            Dim contactGuids(cOpportunity.GetContacts(Nothing).Count) As Guid
+            ' A VB array bound is the upper index, so Count - 1 gives one slot per contact.
+            Dim contactGuids(cOpportunity.GetContacts(Nothing).Count - 1) As Guid
 
             Dim i As Integer = 0
 
@@ -198,6 +198,7 @@ Partial Public Class Opportunities
 
 
             ' Returns the first contact of the fetched list, whether or not the list was shown.
+            If cColl.Count = 0 Then Return Nothing
             Return cColl(0)
         Catch ex As Exception
             Throw (ex)
@@ -232,8 +233,8 @@ Partial Public Class Opportunities
         Try
             ' Passing False keeps the contact views unchanged while collecting companies.
             Dim mContacts As ContactList = GetOpportunityContacts(HostApplication, HostFramework, cOpportunity, False)
-            ' Sized from a second GetContacts call, with Count + 1 slots.
-            Dim companyGuids(cOpportunity.GetContacts(Nothing).Count) As Guid
+            ' One slot per contact collected above.
+            Dim companyGuids(mContacts.Count - 1) As Guid
             Dim i As Integer = 0
 
             For Each tContact As Contact In mContacts
