@@ -146,8 +146,8 @@ Partial Public Class Opportunities
     End Function
 #End Region
     Public Shared Function AddAssociatesGroupsToOpportunity(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal cOpportunity As Act.Framework.Opportunities.Opportunity) As Act.Framework.Groups.GroupList
+        Dim oGroupCompanyPickerDialog As Gallanex.Common.Views.frmSelectGroupCompany = Nothing
         Try
-            Dim oGroupCompanyPickerDialog As Gallanex.Common.Views.frmSelectGroupCompany
             oGroupCompanyPickerDialog = New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Groups")
             ' Pre-selects the groups already linked so the dialog opens with the current state.
             oGroupCompanyPickerDialog.SelectedGroups = GetOpportunityGroups(HostApplication, HostFramework, cOpportunity, False)
@@ -159,11 +159,13 @@ Partial Public Class Opportunities
             Return Nothing
         Catch eX As Exception
             Throw eX
+        Finally
+            If oGroupCompanyPickerDialog IsNot Nothing Then oGroupCompanyPickerDialog.Dispose()
         End Try
     End Function
     Public Shared Function AddAssociatesCompaniesToOpportunity(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal cOpportunity As Act.Framework.Opportunities.Opportunity) As Act.Framework.Companies.CompanyList
+        Dim oGroupCompanyPickerDialog As Gallanex.Common.Views.frmSelectGroupCompany = Nothing
         Try
-            Dim oGroupCompanyPickerDialog As Gallanex.Common.Views.frmSelectGroupCompany
             oGroupCompanyPickerDialog = New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Companies")
             ' Pre-selects the companies already linked to the opportunity.
             oGroupCompanyPickerDialog.SelectedCompanies = GetOpportunityCompanies(HostApplication, HostFramework, cOpportunity, False)
@@ -175,11 +177,13 @@ Partial Public Class Opportunities
             Return Nothing
         Catch eX As Exception
             Throw eX
+        Finally
+            If oGroupCompanyPickerDialog IsNot Nothing Then oGroupCompanyPickerDialog.Dispose()
         End Try
     End Function
     Public Shared Function AddContactToOpportunity(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal cContactList As Act.Framework.Contacts.ContactList) As Act.Framework.Contacts.ContactList
+        Dim oContactPickerDialog As Act.UI.Contacts.ContactPickerDialog = Nothing
         Try
-            Dim oContactPickerDialog As Act.UI.Contacts.ContactPickerDialog
             Dim oLastNameFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
             Dim oFirstNameFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
             Dim oSortCriteria() As Act.Shared.Collections.SortCriteria
@@ -204,6 +208,11 @@ Partial Public Class Opportunities
             Return Nothing
         Catch eX As Exception
             Throw eX
+        Finally
+            If oContactPickerDialog IsNot Nothing Then
+                RemoveHandler oContactPickerDialog.Activated, AddressOf oformPicker_Activated
+                oContactPickerDialog.Dispose()
+            End If
         End Try
     End Function
     Public Shared Sub LineItemAdd(ByVal HostFramework As Act.Framework.ActFramework, ByVal ProductGuidString As String, ByVal cOpportunity As Act.Framework.Opportunities.Opportunity, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal dtProducts As System.Data.DataTable)
@@ -277,6 +286,7 @@ Partial Public Class Opportunities
         Dim oContactFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
 
 
+        RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
         oGridEX = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
 
         ' When CommonPlugin.ACTFM is Nothing, the picker keeps its default columns.
@@ -330,7 +340,7 @@ Partial Public Class Opportunities
             Dim oActivityGuidList() As System.Guid
             ds.ReadXml(strFileNameandPath)
             Dim iCounter As Integer
-            ReDim oActivityGuidList(ds.Tables(0).Rows.Count)
+            ReDim oActivityGuidList(ds.Tables("Activities").Rows.Count - 1)
             iCounter = 0
             For Each oRecord As DataRow In ds.Tables("Activities").Rows
                 ' Every Activities row needs an ActivityGuid in Guid text form. A malformed value
@@ -361,7 +371,7 @@ Partial Public Class Opportunities
         Dim iCounter As Integer
         Try
 
-            ReDim oIDs(ActivityContactCollection.Count)
+            ReDim oIDs(ActivityContactCollection.Count - 1)
             iCounter = 0
             For Each oActivity As Act.Framework.Activities.ActivityContact In ActivityContactCollection
                 ' The Key of each ActivityContact is used as the contact ID for the lookup.
@@ -388,6 +398,7 @@ Partial Public Class Opportunities
             oIDs(0) = New System.Guid(CurrentIDString)
             Dim oContacts As Act.Framework.Contacts.ContactList
             oContacts = HostFramework.Contacts.GetContactsByID(Nothing, oIDs)
+            If oContacts.Count = 0 Then Return Nothing
             If SetCurrent Then
                 ' The first contact returned becomes the host's current contact and is saved
                 ' straight away.

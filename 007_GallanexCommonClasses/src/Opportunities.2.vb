@@ -331,6 +331,7 @@ Partial Public Class Opportunities
 		' The picker's list is found by its control name "listFromGrid"; if no such control
 		' exists, the late-bound DataSource access below fails. The shared CommonPlugin.ACTFM
 		' is used because the event carries no framework.
+		RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
 		Dim cListView As Object = ACTAPPFunctions.FindControlByName("listFromGrid", CType(sender, Control))
 		Dim cContactFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = CommonPlugin.ACTFM.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_LINE1", True)
 
@@ -371,7 +372,7 @@ Partial Public Class Opportunities
 
        Public Shared Function GetCurrentActivityContacts(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityContactCollection As Act.Framework.Activities.ActivityContactCollection, ByVal SetCurrent As Boolean) As Contactlist
            Try
-               Dim oContactid(ActivityContactCollection.Count) As Guid
+               Dim oContactid(ActivityContactCollection.Count - 1) As Guid
                Dim oContactList As ContactList
                Dim i As Integer = 0
                For Each cActivityContact As Act.Framework.Activities.ActivityContact In ActivityContactCollection

@@ -249,7 +249,7 @@ Partial Public Class Opportunities
 
     End Function
     Public Shared Function AddAssociatesGroupsToOpportunity(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal cOpportunity As Opportunity) As GroupList
-        Dim ocFrm As frmSelectGroupCompany
+        Dim ocFrm As frmSelectGroupCompany = Nothing
 
         Try
 
@@ -266,11 +266,13 @@ Partial Public Class Opportunities
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If ocFrm IsNot Nothing Then ocFrm.Dispose()
         End Try
 
     End Function
     Public Shared Function AddAssociatesCompaniesToOpportunity(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal cOpportunity As Opportunity) As CompanyList
-        Dim ocFrm As frmSelectGroupCompany
+        Dim ocFrm As frmSelectGroupCompany = Nothing
 
         Try
 
@@ -285,6 +287,8 @@ Partial Public Class Opportunities
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If ocFrm IsNot Nothing Then ocFrm.Dispose()
         End Try
 
     End Function
@@ -292,7 +296,7 @@ Partial Public Class Opportunities
         Dim oSort As SortCriteria()
         Dim oCallFromCriteria As ContactFieldDescriptor
         Dim oCallToCriteria As ContactFieldDescriptor
-        Dim oformPicker As ContactPickerDialog
+        Dim oformPicker As ContactPickerDialog = Nothing
 
         Try
 
@@ -320,6 +324,11 @@ Partial Public Class Opportunities
 
         Catch ex As Exception
             Throw ex
+        Finally
+            If oformPicker IsNot Nothing Then
+                RemoveHandler oformPicker.Activated, AddressOf oformPicker_Activated
+                oformPicker.Dispose()
+            End If
         End Try
     End Function
     Public Shared Sub LineItemAdd(ByVal HostFramework As Act.Framework.ActFramework, ByVal ProductGuidString As String, ByVal cOpportunity As Opportunity, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal dtProducts As System.Data.DataTable)
@@ -393,6 +402,7 @@ Partial Public Class Opportunities
         Dim ogridList As Object
         Dim oField As ContactFieldDescriptor
 
+        RemoveHandler CType(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
         ' The picker's contact grid is looked up by its control name; its DataSource is
         ' assumed to be a ContactList.
         ogridList = ACTAPPFunctions.FindControlByName("listFromGrid", sender)
@@ -446,7 +456,7 @@ Partial Public Class Opportunities
 
         Try
             'Fill Array
-            ReDim LookupGuids(ActivityContactCollection.Count)
+            ReDim LookupGuids(ActivityContactCollection.Count - 1)
             cntr = 0
             ' Each ActivityContact's Key is used as the contact ID passed to GetContactsByID.
             For Each ActivityContact In ActivityContactCollection
