@@ -63,7 +63,7 @@ Partial Public Class Opportunities
                                         Using cImage = New System.IO.MemoryStream
                                             ' Images are stored as BMP bytes.
                                             cField.GetValue(cOpportunity).Save(cImage, System.Drawing.Imaging.ImageFormat.Bmp)
-                                            cRow(TablePrefix & cField.Alias) = cImage.GetBuffer
+                                            cRow(TablePrefix & cField.Alias) = cImage.ToArray
                                         End Using
                                     Else
                                     End If
@@ -71,7 +71,7 @@ Partial Public Class Opportunities
                                     If Not cRow.Table.Columns(TablePrefix & cField.DisplayName) Is Nothing Then
                                         Using cImage = New System.IO.MemoryStream
                                             cField.GetValue(cOpportunity).Save(cImage, System.Drawing.Imaging.ImageFormat.Bmp)
-                                            cRow(TablePrefix & cField.DisplayName) = cImage.GetBuffer
+                                            cRow(TablePrefix & cField.DisplayName) = cImage.ToArray
                                         End Using
                                     Else
                                     End If
@@ -238,7 +238,7 @@ Partial Public Class Opportunities
     Public Shared Sub RemoveProductRows(ByRef cDataTable As DataTable, ByRef cOpportunity As Act.Framework.Opportunities.Opportunity)
         ' With no opportunity the table is left unchanged.
         If cOpportunity Is Nothing Then Exit Sub
-        For Each cRow As DataRow In cDataTable.Rows
+        For Each cRow As DataRow In cDataTable.Select()
             ' Rows are matched on ParentID, the column the populate methods set from the
             ' opportunity ID.
             If CType(cRow.Item("ParentID"), System.Guid) = cOpportunity.ID Then

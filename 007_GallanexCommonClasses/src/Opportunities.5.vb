@@ -78,7 +78,7 @@ Partial Public Class Opportunities
                                             ' Save(Stream, ImageFormat). The image is stored as
                                             ' BMP bytes.
                                             m_cField.GetValue(cOpportunity).Save(m_MemoryStream, ImageFormat.Bmp)
-                                            cRow(TablePrefix & m_cField.Alias) = m_MemoryStream.GetBuffer()
+                                            cRow(TablePrefix & m_cField.Alias) = m_MemoryStream.ToArray()
                                         End Using
                                     Else
                                         'field is not selected to be in query
@@ -88,7 +88,7 @@ Partial Public Class Opportunities
                                     If Not cRow.Table.Columns(TablePrefix & m_cField.DisplayName) Is Nothing Then
                                         Using m_MemoryStream As MemoryStream = New MemoryStream
                                             m_cField.GetValue(cOpportunity).Save(m_MemoryStream, ImageFormat.Bmp)
-                                            cRow(TablePrefix & m_cField.DisplayName) = m_MemoryStream.GetBuffer()
+                                            cRow(TablePrefix & m_cField.DisplayName) = m_MemoryStream.ToArray()
                                         End Using
 
                                     Else
@@ -292,7 +292,7 @@ Partial Public Class Opportunities
         If cOpportunity Is Nothing Then Exit Sub
         ' Every row must hold a Guid in ParentID. Otherwise the CType cast throws, and rows
         ' already marked stay deleted but uncommitted.
-        For Each r As System.Data.DataRow In cDataTable.Rows
+        For Each r As System.Data.DataRow In cDataTable.Select()
             If CType(r("ParentID"), Guid) = cOpportunity.ID Then
                 r.Delete()
             End If

@@ -52,14 +52,14 @@ Partial Public Class Opportunities
                                     If cRow.Table.Columns(TablePrefix & cField.Alias) IsNot Nothing Then
                                         Using stream = New MemoryStream()
                                             cField.GetValue(cOpportunity).Save(stream, Imaging.ImageFormat.Bmp)
-                                            cRow(TablePrefix & cField.Alias) = stream.GetBuffer
+                                            cRow(TablePrefix & cField.Alias) = stream.ToArray
                                         End Using
                                     End If
                                 Else
                                     If cRow.Table.Columns(TablePrefix & cField.DisplayName) IsNot Nothing Then
                                         Using stream = New MemoryStream()
                                             cField.GetValue(cOpportunity).Save(stream, Imaging.ImageFormat.Bmp)
-                                            cRow(TablePrefix & cField.DisplayName) = stream.GetBuffer
+                                            cRow(TablePrefix & cField.DisplayName) = stream.ToArray
                                         End Using
                                     End If
                                 End If
@@ -248,7 +248,7 @@ ByVal cOpportunity As Act.Framework.Opportunities.Opportunity) As String
         If cOpportunity Is Nothing Then
             Exit Sub
         End If
-        For Each cRow As DataRow In cDataTable.Rows
+        For Each cRow As DataRow In cDataTable.Select()
             ' A DBNull or non-Guid ParentID makes this cast throw, and nothing in this method
             ' catches it, so the caller receives the exception.
             If CType(cRow("ParentID"), Guid) = cOpportunity.ID Then
