@@ -67,7 +67,7 @@ Partial Public Class Opportunities
                         objValue = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, "ActualCloseDate").GetValue(CurrentOpportunity)
                     End Try
                     Try
-                        objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
+                        If objValue IsNot Nothing Then objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
                     Catch ex As Exception
                     End Try
 
@@ -128,7 +128,7 @@ Partial Public Class Opportunities
                 Case "CreateDate".ToUpper, "OPPORTUNITY.Created".ToUpper, "OPPORTUNITY.CreateDate".ToUpper
                     objValue = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, "CreateDate").GetValue(CurrentOpportunity)
                     Try
-                        objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
+                        If objValue IsNot Nothing Then objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
                     Catch ex As Exception
                     End Try
 
@@ -172,7 +172,7 @@ Partial Public Class Opportunities
                         objValue = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, "EditDate").GetValue(CurrentOpportunity)
                     End Try
                     Try
-                        objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
+                        If objValue IsNot Nothing Then objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
                     Catch ex As Exception
                     End Try
 
@@ -204,7 +204,7 @@ Partial Public Class Opportunities
                         objValue = Gallanex.Common.Classes.Opportunities.GetOpportunityFieldDescriptorByANYMutable(HostFramework, "OpenDate").GetValue(CurrentOpportunity)
                     End Try
                     Try
-                        objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
+                        If objValue IsNot Nothing Then objValue = String.Format(dateformatstring, Convert.ToDateTime(objValue))
                     Catch ex As Exception
                     End Try
 
@@ -274,6 +274,7 @@ Partial Public Class Opportunities
                         Case "3"
                             svalue = "Won"
                     End Select
+                    If svalue <> String.Empty Then objValue = svalue
                 Case "Total".ToUpper, "OPPORTUNITY.Total".ToUpper 'Total amount
                     Try
                         ' DirectCast needs the boxed value to be exactly a Decimal, unlike CDec.

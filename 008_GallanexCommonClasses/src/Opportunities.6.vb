@@ -191,6 +191,7 @@ Partial Public Class Opportunities
                         Case "3"
                             sStatusString = "Won"
                     End Select
+                    If sStatusString <> String.Empty Then OpportunityGetValueReturnString = sStatusString
 
                 Case "Total".ToUpper, "OPPORTUNITY.Total".ToUpper
                     Try
