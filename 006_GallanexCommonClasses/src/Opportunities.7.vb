@@ -25,9 +25,9 @@ Partial Public Class Opportunities
                     If oField.DisplayName IsNot Nothing Then
                         If lShowColumnNames Then
                             ' With column names shown, the label becomes e.g. "Amount
-                            ' [TBL_OPPORTUNITY.AMOUNT]". Unlike the branch below, the fourth
-                            ' argument here is the bare DisplayName, with no "OPP:" prefix.
-                            FieldList.Add(New ObjectMergeField(oField.ColumnName, oField.DisplayName + " [" & oField.TableName & "." & oField.ColumnName & "]", oField.ColumnName, oField.DisplayName, IIf(oField.Alias = Nothing, oField.DisplayName, oField.Alias), "OBJ:Opportunity"))
+                            ' [TBL_OPPORTUNITY.AMOUNT]". As in the branch below, the fourth
+                            ' argument here is the DisplayName with the "OPP:" prefix.
+                            FieldList.Add(New ObjectMergeField(oField.ColumnName, oField.DisplayName + " [" & oField.TableName & "." & oField.ColumnName & "]", oField.ColumnName, "OPP:" + oField.DisplayName, IIf(oField.Alias = Nothing, oField.DisplayName, oField.Alias), "OBJ:Opportunity"))
                         Else
                             ' In VB, comparing a string to Nothing with = is also true for "",
                             ' so an empty alias falls back to DisplayName just as a null one

@@ -43,13 +43,13 @@ Partial Public Class Opportunities
 
                     ' With column names shown, the label carries the source after the display
                     ' name, so display "Amount", table "T" and column "C" give "Amount [T.C]".
-                    ' This branch passes the bare display name as the fourth argument, while the
-                    ' other branch adds the "OPP:" prefix.
+                    ' Both branches pass the display name with the "OPP:" prefix as the fourth
+                    ' argument.
                     If lShowColumnNames Then
                         ' VB string equality treats Nothing and "" alike, so a missing or empty
                         ' alias both fall back to the display name. IIf evaluates both arguments
                         ' before choosing one.
-                        Fields.Add(New OBJ.ObjectMergeField(C.ColumnName, C.DisplayName & " [" & C.TableName & "." & C.ColumnName & "]", C.ColumnName, C.DisplayName, IIf(C.Alias = vbNullString, C.DisplayName, C.Alias), "OBJ:Opportunity"))
+                        Fields.Add(New OBJ.ObjectMergeField(C.ColumnName, C.DisplayName & " [" & C.TableName & "." & C.ColumnName & "]", C.ColumnName, "OPP:" & C.DisplayName, IIf(C.Alias = vbNullString, C.DisplayName, C.Alias), "OBJ:Opportunity"))
                     Else
                         Fields.Add(New OBJ.ObjectMergeField(C.ColumnName, C.DisplayName, C.ColumnName, "OPP:" & C.DisplayName, IIf(C.Alias = vbNullString, C.DisplayName, C.Alias), "OBJ:Opportunity"))
                     End If
