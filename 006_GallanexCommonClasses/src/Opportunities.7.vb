@@ -140,10 +140,10 @@ Partial Public Class Opportunities
     End Function
 
     ''' <summary>
-    ''' Convenience entry that fixes the leading Boolean argument to False. Note that the
-    ''' declared result is an array of ArrayList, not a single ArrayList.
+    ''' Convenience entry that fixes the leading Boolean argument to False. The result is the
+    ''' single ArrayList of merge fields.
     ''' </summary>
-    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal HostFramework As Act.Framework.ActFramework) As Collections.ArrayList()
+    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal HostFramework As Act.Framework.ActFramework) As Collections.ArrayList
         Try
             Return GetOpportunityLineItemsMergeFields(False, HostFramework)
         Catch ex As Exception

@@ -14,7 +14,7 @@ Partial Public Class Opportunities
 	''' Lists the nine fixed opportunity line-item fields. Each one uses the same text for all four
 	''' name arguments and is tagged OBJ:Opportunity.
 	''' </summary>
-	Public Shared Function GetOpportunityLineItemsMergeFields(ByVal lShowColumnNames As Boolean, ByVal ACTFM As Act.Framework.ActFramework) As System.Collections.ArrayList()
+	Public Shared Function GetOpportunityLineItemsMergeFields(ByVal lShowColumnNames As Boolean, ByVal ACTFM As Act.Framework.ActFramework) As System.Collections.ArrayList
 		Try
 			' Declared As Object, so each Add below is resolved at run time.
 			Dim mMergeFieldsObject As Object = New System.Collections.ArrayList

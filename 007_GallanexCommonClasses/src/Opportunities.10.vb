@@ -23,7 +23,7 @@ Partial Public Class Opportunities
 	''' <summary>
 	''' Shortcut that passes False for lShowColumnNames.
 	''' </summary>
-	Public Shared Function GetOpportunityLineItemsMergeFields(HostFramework As ActFramework) As ArrayList()
+	Public Shared Function GetOpportunityLineItemsMergeFields(HostFramework As ActFramework) As ArrayList
 		Try
 
 			Return GetOpportunityLineItemsMergeFields(False, HostFramework)
@@ -34,7 +34,7 @@ Partial Public Class Opportunities
 	''' <summary>
 	''' Returns the fields specific for the Opportunity.
 	''' </summary>
-	Public Shared Function GetOpportunityLineItemsMergeFields(lShowColumnNames As Boolean, ACTFM As ActFramework) As ArrayList()
+	Public Shared Function GetOpportunityLineItemsMergeFields(lShowColumnNames As Boolean, ACTFM As ActFramework) As ArrayList
 
 		Try
 			Dim MergeFields As Object = New ArrayList

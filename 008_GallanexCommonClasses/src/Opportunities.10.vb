@@ -13,7 +13,7 @@ Partial Public Class Opportunities
     ''' <summary>
     ''' This is the short form of the overload below, with lShowColumnNames set to False.
     ''' </summary>
-    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal HostFramework As ActFramework) As ArrayList()
+    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal HostFramework As ActFramework) As ArrayList
         Try
             Return GetOpportunityLineItemsMergeFields(False, HostFramework)
         Catch ex As Exception
@@ -21,7 +21,7 @@ Partial Public Class Opportunities
         End Try
     End Function
 
-    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal lShowColumnNames As Boolean, ByVal ACTFM As ActFramework) As ArrayList()
+    Public Shared Function GetOpportunityLineItemsMergeFields(ByVal lShowColumnNames As Boolean, ByVal ACTFM As ActFramework) As ArrayList
         Try
             Dim al_subTotals As Object = New ArrayList()
             ' All nine line-item fields pass the same text in every name argument and share the
@@ -36,7 +36,7 @@ Partial Public Class Opportunities
             al_subTotals.Add(New Objects.ObjectMergeField("Quantity", "Quantity", "Quantity", "Quantity", Nothing, "OBJ:Opportunity"))
             al_subTotals.Add(New Objects.ObjectMergeField("SubTotal", "SubTotal", "SubTotal", "SubTotal", Nothing, "OBJ:Opportunity"))
 
-            Return CType(al_subTotals, ArrayList())
+            Return CType(al_subTotals, ArrayList)
         Catch ex As Exception
             Throw ex
         End Try
