@@ -70,12 +70,13 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Function GetOpportunity(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework) As Opportunity
         Try
-            Dim ActionsContactView As New frmSelectOpportunities(HostApplication, HostFramework)
+            Using ActionsContactView As New frmSelectOpportunities(HostApplication, HostFramework)
 
             If ActionsContactView.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Only index 0 is used, so any further selections are ignored.
                 Return ActionsContactView.SelectedOpportuinities(0)
             End If
+            End Using
 
         Catch ex As PermissionDeniedException
             ' A permission failure is shown to the user. Any other failure is only written to the
@@ -126,7 +127,7 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Sub ChangeValues(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework, ByVal OpportunityList As OpportunityList, ByVal sType As String)
         Try
-            Dim frm As New UpdateOpportunities(HostFramework, HostApplication)
+            Using frm As New UpdateOpportunities(HostFramework, HostApplication)
             ' The prompt shows the count of opportunities before anything is changed, for example
             ' "Update 3 opportunities?".
             frm.SetLblText("Update " + OpportunityList.Count.ToString + " opportunities?")
@@ -169,6 +170,7 @@ Partial Public Class Opportunities
                     opp.Update()
                 Next
             End If
+            End Using
         Catch ex As Exception
             ' An exception stops the loop. Opportunities already saved keep their changes, and the
             ' rest are left as they were.
@@ -217,8 +219,8 @@ Partial Public Class Opportunities
             ' gets the fallback text instead of an exception.
             Select Case opporutnityEntityFieldInfo.ACTFieldType
                 Case FieldDataType.Date
-                    dValue = CDate(opporutnityEntityFieldInfo.GetValue(CurrentOpportunity))
                     Try
+                        dValue = CDate(opporutnityEntityFieldInfo.GetValue(CurrentOpportunity))
                         ' A Date compared with Nothing is tested against its default value, so a
                         ' Date left at that default counts as empty.
                         If dValue = Nothing Then
@@ -312,11 +314,11 @@ Partial Public Class Opportunities
                     End Try
                 Case FieldDataType.Currency
                     Try
-                        iIntValue = CInt(opporutnityEntityFieldInfo.GetValue(CurrentOpportunity))
-                        If iIntValue = Nothing Then
+                        dblDoubleValue = CDec(opporutnityEntityFieldInfo.GetValue(CurrentOpportunity))
+                        If dblDoubleValue = Nothing Then
                             sRetValue = ""
                         Else
-                            sRetValue = iIntValue.ToString("c")
+                            sRetValue = dblDoubleValue.ToString("c")
                         End If
                     Catch ex As Exception
 
@@ -391,7 +393,9 @@ Partial Public Class Opportunities
             ' The fallback is put in before the RTF conversion, so the converter always receives
             ' some text.
             If sRetValue = String.Empty Then sRetValue = sEmptyReturnStringValue
-            sRetValue = RTF.ConvertMEMOtoASC(sRetValue, New RichTextBox)
+            Using rtb As New RichTextBox
+                sRetValue = RTF.ConvertMEMOtoASC(sRetValue, rtb)
+            End Using
             ' Checked again because memo RTF can convert to an empty string.
             If sRetValue = String.Empty Then sRetValue = sEmptyReturnStringValue
             Return sRetValue
@@ -433,7 +437,7 @@ Partial Public Class Opportunities
             ' collected IDs, so the work grows with contacts times links.
             Dim fullContactList As Act.Framework.Contacts.ContactList = HostFramework.Contacts.GetContacts(Nothing)
 
-            Dim inverseGuids(fullContactList.Count - (guids.Length - 1)) As Guid
+            Dim inverseGuids(fullContactList.Count - 1) As Guid
             Dim j As Integer = 0
             For Each thisContact As Act.Framework.Contacts.Contact In fullContactList
                 Dim bIsIn As Boolean = False
@@ -452,6 +456,7 @@ Partial Public Class Opportunities
                     End Try
                 End If
             Next
+            ReDim Preserve inverseGuids(System.Math.Max(j, 1) - 1)
             Return HostFramework.Contacts.GetContactsByID(Nothing, inverseGuids)
         Catch ex As Exception
             Throw ex

@@ -154,7 +154,7 @@ Partial Public Class Opportunities
                    cContactList = HostFramework.Contacts.GetContactsByID(Nothing, gContactID)
                Else
                    Dim cGridContactList As ContactList = HostFramework.Contacts.GetContacts(Nothing)
-                   ReDim gContactID(cGridContactList.Count - (oCurrentGuids.Count - 1))
+                   ReDim gContactID(cGridContactList.Count)
                    i = 0
                    For Each cContact As Contact In cGridContactList
                        Dim lFound As Boolean = False

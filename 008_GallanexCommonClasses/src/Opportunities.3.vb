@@ -208,7 +208,7 @@ Partial Public Class Opportunities
             Else
                 'Reverse Lookup - return all contacts except the ones in the list
                 Dim allContacts As ContactList = HostFramework.Contacts.GetContacts(Nothing)
-                Dim laContactIDs(allContacts.Count - (lstOpportunityIDs.Count - 1)) As Guid
+                Dim laContactIDs(allContacts.Count) As Guid
                 Dim ctr As Integer = 0
                 Dim bFound As Boolean
                 Dim c As Contact

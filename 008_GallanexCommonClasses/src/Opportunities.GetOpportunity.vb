@@ -14,12 +14,13 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Function GetOpportunity(ByVal HostApplication As ActApplication, ByVal HostFramework As ActFramework) As Opportunity
         Try
-            Dim ActionsContactView As New frmSelectOpportunities(HostApplication, HostFramework)
+            Using ActionsContactView As New frmSelectOpportunities(HostApplication, HostFramework)
 
             If ActionsContactView.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Only index 0 is used, so any further selections are ignored.
                 Return ActionsContactView.SelectedOpportuinities(0)
             End If
+            End Using
 
         Catch ex As PermissionDeniedException
             ' A permission failure is shown to the user. Any other failure is only written to the

@@ -104,11 +104,8 @@ Partial Public Class Opportunities
             Dim lBooleanval As Boolean = False
             Select Case m_ContactFieldDescriptor.ACTFieldType
                 Case CType(13, FieldDataType)
-                    ' The conversion is outside the Try here, unlike the other date cases, so
-                    ' a failed CDate reaches the outer handler and is rethrown as
-                    ' field-not-found.
-                    dTemp = CDate(m_ContactFieldDescriptor.GetValue(CurrentOpportunity))
                     Try
+                        dTemp = CDate(m_ContactFieldDescriptor.GetValue(CurrentOpportunity))
                         ' Date.MinValue marks a date that was never set and is shown as empty,
                         ' so the caller's placeholder appears instead.
                         If dTemp = Date.MinValue Then
@@ -217,14 +214,13 @@ Partial Public Class Opportunities
 
                 Case CType(8, FieldDataType)
                     Try
-                        iTemp = CInt(m_ContactFieldDescriptor.GetValue(CurrentOpportunity))
-                        If iTemp = 0 Then
+                        Dim dCurrency As Decimal = CDec(m_ContactFieldDescriptor.GetValue(CurrentOpportunity))
+                        If dCurrency = 0 Then
                             sReturnValue = "" 'had to set to empty string to change value
                         Else
-                            ' CInt rounds to the nearest whole number, halves to even, before
-                            ' formatting. So 1234.56 becomes 1235 and "c" gives the current
-                            ' culture's currency text, for example "$1,235.00" under en-US.
-                            sReturnValue = iTemp.ToString("c")
+                            ' "c" gives the current culture's currency text with the cents kept,
+                            ' for example "$1,234.56" under en-US.
+                            sReturnValue = dCurrency.ToString("c")
                         End If
                     Catch ex As Exception
 
@@ -319,9 +315,10 @@ Partial Public Class Opportunities
                 ' comes first. Rich text is rendered through a RichTextBox so that only the
                 ' plain text is returned.
                 If sReturnValue.StartsWith("{\rtf") Then
-                    Dim myDecRTB As New System.Windows.Forms.RichTextBox
-                    myDecRTB.Rtf = sReturnValue
-                    sReturnValue = myDecRTB.Text
+                    Using myDecRTB As New System.Windows.Forms.RichTextBox
+                        myDecRTB.Rtf = sReturnValue
+                        sReturnValue = myDecRTB.Text
+                    End Using
 
                 Else
                     sReturnValue = sReturnValue
@@ -370,10 +367,8 @@ Partial Public Class Opportunities
 
             Else 'reserve lookup - NOT IN LIST
                 Dim cntlist As ContactList = HostFramework.Contacts.GetContacts(Nothing)
-                ' The upper bound is the total contact count minus the collected ID count plus
-                ' one. For 100 contacts and 3 collected IDs this gives NewGuidString(98),
-                ' which is 99 slots. Slots that are never filled keep the default Guid value.
-                Dim NewGuidString(cntlist.Count - (GuidString.Length - 1)) As Guid
+                ' Room for every contact; the array is cut to the filled slots below.
+                Dim NewGuidString(cntlist.Count - 1) As Guid
                 Dim counter As Integer = 0
                 For Each c As Contact In cntlist
 
@@ -397,6 +392,7 @@ Partial Public Class Opportunities
                         End Try
                     End If
                 Next
+                ReDim Preserve NewGuidString(System.Math.Max(counter, 1) - 1)
 
                 Dim contactList As ContactList = HostFramework.Contacts.GetContactsByID(Nothing, NewGuidString)
                 Return contactList
@@ -513,11 +509,11 @@ Partial Public Class Opportunities
     'Comment : Gets the DataTable based on Column Headings INCLUDES DataTypes as well 
     '*****************************************************************************
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
+        Dim connection As OleDbConnection = Nothing
+        Dim dreader As OleDbDataReader = Nothing
         Try
 
-            Dim connection As OleDbConnection = Nothing
             Dim command As OleDbCommand = Nothing
-            Dim dreader As OleDbDataReader = Nothing
 
             Dim dtWork As DataTable = Nothing
 
@@ -573,7 +569,8 @@ Partial Public Class Opportunities
         Catch ex As Exception
             Throw ex
         Finally
-
+            If dreader IsNot Nothing Then dreader.Close()
+            If connection IsNot Nothing Then connection.Close()
         End Try
 
     End Function
