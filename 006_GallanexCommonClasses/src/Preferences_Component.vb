@@ -87,6 +87,7 @@ Public Class Preferences_Component
                 ' value. If that also fails, the outer catch only logs.
                 File.Delete(ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
        {oDataSetConfig.Tables(0).Columns("PreferenceName")}
@@ -211,14 +212,13 @@ Public Class Preferences_Component
         Dim NeedSave As Boolean = False
         Try
 
-            ' Lookup trims the name, but a new row stores it as given. A padded name is saved
-            ' but not found by later lookups.
+            ' Lookup trims the name, and a new row stores it trimmed.
             Dim tmpDR As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
 
             If tmpDR Is Nothing Then
 
                 Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oDataRow("PreferenceName") = AttributeName
+                oDataRow("PreferenceName") = AttributeName.Trim
                 oDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oDataRow)
                 NeedSave = True
@@ -245,6 +245,7 @@ Public Class Preferences_Component
         Catch ex As Exception
             ' After any failure, waits one second and retries the write once. Nothing is
             ' returned whether or not the retry succeeds, and the in-memory change is kept.
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             Threading.Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)

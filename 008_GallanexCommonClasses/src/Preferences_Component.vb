@@ -123,6 +123,7 @@ Public Class Preferences_Component
                 ' handler only logs it, and the instance has no usable table.
                 IO.File.Delete(ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try
@@ -248,7 +249,7 @@ Public Class Preferences_Component
             If oRowFind Is Nothing Then
                 Dim oRow As DataRow
                 oRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oRow("PreferenceName") = AttributeName
+                oRow("PreferenceName") = AttributeName.Trim
                 oRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oRow)
                 bDirty = True
@@ -277,6 +278,7 @@ Public Class Preferences_Component
         Catch oErr As Exception
             ' After any failure this waits 5 s and retries the write once. The caller gets
             ' Nothing whether or not the retry works.
+            LogError.Write(oErr, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
