@@ -1003,9 +1003,9 @@ Public Class Preferences_GallanexSDK_Custom
 
                 Dim FileNameWithPath As String = AppCustomViewsFolder + "CustomViews.xml"
 
-                ' This replaces only the local ds because the parameter is ByVal. The caller keeps
-                ' its own DataSet object, which still has no CustomViews table.
-                ds = CreateSubEntitiesDataset(FileNameWithPath)
+                ' The empty table is added to the caller's DataSet object, because the parameter is
+                ' ByVal and a replaced ds would not reach the caller.
+                ds.Tables.Add(CreateSubEntitiesDataset(FileNameWithPath).Tables("CustomViews").Clone())
 
             End If
             Dim rowFound As Boolean = False

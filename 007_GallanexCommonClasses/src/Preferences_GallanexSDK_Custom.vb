@@ -744,10 +744,9 @@ Public Class Preferences_GallanexSDK_Custom
                 ' Shown modally before the file is rebuilt.
                 MessageBox.Show("A preference file is corrupted and will be recreated : " + Me.AppCustomViewsFolder & "CustomViews.xml", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim SourceFile As String = AppCustomViewsFolder & "CustomViews.xml"
-                ' The new set is bound to the local parameter only, so the caller's set still
-                ' lacks the table. GetSubEntitiesDataSet then throws on its column check and falls
-                ' back to a new empty set.
-                ds = CreateSubEntitiesDataset(SourceFile)
+                ' The empty table is added to the caller's set, as a new set bound to the ByVal
+                ' parameter would not reach the caller.
+                ds.Tables.Add(CreateSubEntitiesDataset(SourceFile).Tables("CustomViews").Clone())
             End If
 
             Dim ThisEnity As CustomEntityDescriptor

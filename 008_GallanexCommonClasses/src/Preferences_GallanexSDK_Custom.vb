@@ -763,12 +763,12 @@ Public Class Preferences_GallanexSDK_Custom
         Try
             If ds Is Nothing Then Exit Sub
 
-            ' When the table is missing, the user is told, and a freshly created, empty dataset is
-            ' used for the rest of this method.
+            ' When the table is missing, the user is told, and a freshly created, empty table is
+            ' added to the caller's dataset for the rest of this method.
             If ds.Tables("CustomViews") Is Nothing Then
                 MessageBox.Show("A preference file is corrupted and will be recreated : " & AppCustomViewsFolder & "CustomViews.xml", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim FileNameandPath As String = AppCustomViewsFolder & "CustomViews.xml"
-                ds = CreateSubEntitiesDataset(FileNameandPath)
+                ds.Tables.Add(CreateSubEntitiesDataset(FileNameandPath).Tables("CustomViews").Clone())
             End If
 
             Dim Found As Boolean = False
