@@ -25,7 +25,7 @@ Public Class Preferences_Memory
 
     Public Property PreferenceFolderShared() As String
         Get
-            If _PreferenceFolderShared.EndsWith("\") = False Then
+            If _PreferenceFolderShared IsNot Nothing AndAlso _PreferenceFolderShared.EndsWith("\") = False Then
                 _PreferenceFolderShared = _PreferenceFolderShared & "\"
             End If
 
@@ -217,7 +217,7 @@ Public Class Preferences_Memory
                 p_oDRAttribute = .Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
                 If p_oDRAttribute Is Nothing Then
                     Dim p_odDR As DataRow = .Tables(ConfigTableName).NewRow
-                    p_odDR("PreferenceName") = AttributeName
+                    p_odDR("PreferenceName") = AttributeName.Trim
                     p_odDR("PreferenceValue") = Value
                     .Tables(0).Rows.Add(p_odDR)
                 Else

@@ -18,7 +18,7 @@ Public Class Preferences_Memory
         Get
             ' The getter appends the trailing backslash so that folder names can be joined
             ' straight onto it.
-            If Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared += "\"
+            If _PreferenceFolderShared IsNot Nothing AndAlso Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared += "\"
             Return _PreferenceFolderShared
         End Get
         Set(ByVal Value As String)
@@ -174,7 +174,7 @@ Public Class Preferences_Memory
                 DR = .Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
                 If DR Is Nothing Then
                     oRow = .Tables(ConfigTableName).NewRow
-                    oRow("PreferenceName") = AttributeName
+                    oRow("PreferenceName") = AttributeName.Trim
                     oRow("PreferenceValue") = Value
                     .Tables(0).Rows.Add(oRow)
                 Else

@@ -33,12 +33,12 @@ Public Class Preferences_Memory
     ''' <summary>
     ''' The getter appends a trailing backslash and keeps it, so "C:\Share" reads back as
     ''' "C:\Share\". The field stays Nothing unless a shared folder was given, and reading it then
-    ''' throws.
+    ''' returns Nothing.
     ''' </summary>
     Public Property PreferenceFolderShared() As String
         Get
             '//Make sure shared folder ends with a "\"
-            If _PreferenceFolderShared.EndsWith("\") = False Then
+            If _PreferenceFolderShared IsNot Nothing AndAlso _PreferenceFolderShared.EndsWith("\") = False Then
                 _PreferenceFolderShared &= "\"
             End If
             Return _PreferenceFolderShared
@@ -251,7 +251,7 @@ Public Class Preferences_Memory
                 oDataRow = .Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
                 If oDataRow Is Nothing Then
                     NewDataRow = .Tables(ConfigTableName).NewRow
-                    NewDataRow("PreferenceName") = AttributeName
+                    NewDataRow("PreferenceName") = AttributeName.Trim
                     NewDataRow("PreferenceValue") = Value
                     .Tables(0).Rows.Add(NewDataRow)
                 Else
