@@ -106,6 +106,7 @@ Public Class Preferences_Powerstrip
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             Catch ex As Exception
                 IO.File.Delete(Me.ConfigFilename)
+                oDataSetConfig.Reset()
                 Me.CreateConfigXMlFile()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
