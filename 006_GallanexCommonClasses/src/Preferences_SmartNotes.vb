@@ -296,11 +296,11 @@ Public Class Preferences_SmartNotes
 
         Catch ex As Exception
             ' The whole file is retried once after a one second wait. If that retry works, the
-            ' function ends without Return and the caller gets Nothing, not Value. If it
-            ' fails, the first exception is thrown.
+            ' caller gets Value. If it fails, the first exception is thrown.
             System.Threading.Thread.Sleep(1000)
             Try
                 Me.oDataSetConfig.WriteXml(Me.AppConfigFilename)
+                Return Value
             Catch exb As Exception
                 Throw ex
             End Try
@@ -332,6 +332,7 @@ Public Class Preferences_SmartNotes
     End Function
     Public Sub LoadRulesEmail(ByVal ScheduleEmailAlerts As Janus.Windows.Schedule.Schedule)
         Try
+            If Me._PreferenceFolderShared Is Nothing Then Exit Sub
             Dim fileName As String = Me.PreferenceFolderShared & "EmailRules.XML"
 
             If (System.IO.File.Exists(fileName)) Then
@@ -350,6 +351,7 @@ Public Class Preferences_SmartNotes
 
     Public Sub SaveRules(ByVal SmartRules As dsSmartNoteRules)
         Try
+            If Me._PreferenceFolderShared Is Nothing Then Exit Sub
             SmartRules.WriteXml(Me.PreferenceFolderShared & "SmartRules.XML", XmlWriteMode.WriteSchema)
         Catch ex As Exception
             Throw ex
@@ -360,6 +362,7 @@ Public Class Preferences_SmartNotes
         Try
             ' Same file name as the Schedule overload below, and the file LoadRulesEmail reads
             ' as appointments.
+            If Me._PreferenceFolderShared Is Nothing Then Exit Sub
             SmartRules.WriteXml(Me.PreferenceFolderShared & "EmailRules.XML", XmlWriteMode.WriteSchema)
         Catch ex As Exception
             Throw ex
@@ -368,6 +371,7 @@ Public Class Preferences_SmartNotes
 
     Public Sub SaveRulesEmail(ByVal ScheduleEmailAlerts As Janus.Windows.Schedule.Schedule)
         Try
+            If Me._PreferenceFolderShared Is Nothing Then Exit Sub
             Dim fileName As String = Me.PreferenceFolderShared & "EmailRules.XML"
             ' FileMode.Create truncates any existing file before the appointments are written.
             Using stream As FileStream = New System.IO.FileStream(fileName, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
@@ -469,9 +473,9 @@ Public Class Preferences_SmartNotes
                 bFound = False
                 For Each drAvail In dsRules.Tables(0).Rows
 
-                    ' Rows are matched on the user's Key, and the row's Key is then replaced
+                    ' Rows are matched on the user's Key or ContactId, and the row's Key is then replaced
                     ' by the user's ContactId. AcceptChanges marks the row unchanged at once.
-                    If drAvail.Item("Key") = oUser.Key.ToString() Then
+                    If drAvail.Item("Key") = oUser.Key.ToString() OrElse drAvail.Item("Key").ToString() = oUser.ContactId.ToString() Then
                         drAvail.Item("Key") = oUser.ContactId
                         drAvail.AcceptChanges()
                         bFound = True

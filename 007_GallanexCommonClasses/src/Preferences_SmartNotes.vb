@@ -315,6 +315,7 @@ Public Class Preferences_SmartNotes
             Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
+                Return Value
             Catch exII As Exception
                 Throw ex
             End Try
@@ -435,9 +436,9 @@ Public Class Preferences_SmartNotes
 
                 CalSmartNoteFound = False
                 For Each row As DataRow In UsersDs.Tables(0).Rows
-                    ' A stored row whose Key equals the user's Key is rewritten to hold that
-                    ' user's ContactId.
-                    If row("Key") = ActRow.Key.ToString Then
+                    ' A stored row whose Key equals the user's Key or ContactId is rewritten to hold
+                    ' that user's ContactId.
+                    If row("Key") = ActRow.Key.ToString OrElse row("Key").ToString = ActRow.ContactId.ToString Then
                         row("Key") = ActRow.ContactId
                         row.AcceptChanges()
                         CalSmartNoteFound = True

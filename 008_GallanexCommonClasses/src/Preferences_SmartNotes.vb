@@ -246,11 +246,11 @@ Public Class Preferences_SmartNotes
             Return Value
         Catch ex As Exception
             ' On failure it waits 5 seconds and tries once more. If that retry works, the
-            ' function returns Nothing instead of Value. If it fails, the original error is
-            ' rethrown.
+            ' function returns Value. If it fails, the original error is rethrown.
             System.Threading.Thread.Sleep(5000)
             Try
                 Me.oDataSetConfig.WriteXml(Me.AppConfigFilename)
+                Return Value
             Catch
                 Throw ex
             End Try
@@ -394,9 +394,9 @@ Public Class Preferences_SmartNotes
             For Each ActRow As Act.Framework.ActivityAvailUsers.AvailUser In HostFramework.Activities.GetAvailUsers
                 UserExists = False
                 For Each CalEntry As DataRow In CalAvailUsers.Tables(0).Rows
-                    ' A stored row matches when its Key equals the user's Key. The Key is then
+                    ' A stored row matches when its Key equals the user's Key or ContactId. The Key is then
                     ' replaced with the ContactId and marked unchanged.
-                    If CalEntry.Item("Key") = ActRow.Key.ToString Then
+                    If CalEntry.Item("Key") = ActRow.Key.ToString OrElse CalEntry.Item("Key").ToString = ActRow.ContactId.ToString Then
                         CalEntry.Item("Key") = ActRow.ContactId
                         CalEntry.AcceptChanges()
                         UserExists = True
