@@ -484,7 +484,7 @@ Public Class Preferences_SocialNetworking
             ' copy.
             fs = New IO.FileStream(PreferenceFolder & AssemblyInfo.Product & ".html", IO.FileMode.Create, IO.FileAccess.Write)
             sw = New IO.StreamWriter(fs)
-
+            Try
             sw.WriteLine("<!DOCTYPE HTML PUBLIC '-//W3C//DTD HTML 3.2 Final//EN'>")
             sw.WriteLine("<html>")
             sw.WriteLine(vbTab & "<head>")
@@ -525,9 +525,10 @@ Public Class Preferences_SocialNetworking
             sw.WriteLine(vbTab & vbTab & "</table>")
             sw.WriteLine(vbTab & "</body>")
             sw.WriteLine("</html>")
-
+            Finally
             ' Closing the writer also closes the underlying FileStream.
             sw.Close()
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "PreferencesDataSet:New")
@@ -610,6 +611,7 @@ Public Class Preferences_SocialNetworking
                 LogError.Write(ex, "PreferencesDataSet:SetValue")
                 Return Nothing
             End If
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

@@ -504,6 +504,7 @@ Public Class Preferences_SocialNetworking
             ' after AssemblyInfo.Product with ".html" added, in the preference folder.
             ofs = New System.IO.FileStream(PreferenceFolder & AssemblyInfo.Product & ".html", IO.FileMode.Create, IO.FileAccess.Write)
             osw = New System.IO.StreamWriter(ofs)
+            Try
             osw.WriteLine("<!DOCTYPE HTML PUBLIC '-//W3C//DTD HTML 3.2 Final//EN'>")
             osw.WriteLine("<html>")
             osw.WriteLine("	<head>")
@@ -542,8 +543,10 @@ Public Class Preferences_SocialNetworking
             osw.WriteLine("		</table>")
             osw.WriteLine("	</body>")
             osw.WriteLine("</html>")
+            Finally
             ' Closing the writer also closes the FileStream beneath it.
             osw.Close()
+            End Try
 
         Catch ex As Exception
             ' A failure anywhere above leaves the instance built, possibly without a loaded
@@ -614,6 +617,7 @@ Public Class Preferences_SocialNetworking
             oDataSetConfig.WriteXml(AppConfigFilename) ' must be written in readable xml (not encrytped) since we allow access to the text file.
             Return Value
         Catch Ex As Exception
+            Common.Utilities.LogError.Write(Ex, "PreferencesDataSet:SetValue")
             ' Any failure above lands here, including a failed lookup or add. The row in
             ' memory may already hold the new value, so GetValue can return it even when the
             ' file was not written. One retry follows after 1 second, unless the settings

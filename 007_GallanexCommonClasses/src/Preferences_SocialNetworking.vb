@@ -429,7 +429,7 @@ Public Class Preferences_SocialNetworking
             ' The page is overwritten with FileMode.Create on every construction, named after
             ' AssemblyInfo.Product. It is written only if the config load above succeeded,
             ' because both share one Try.
-            Dim oSWriter As New StreamWriter(oStream)
+            Using oSWriter As New StreamWriter(oStream)
             oSWriter.WriteLine("<!DOCTYPE HTML PUBLIC '-//W3C//DTD HTML 3.2 Final//EN'>")
             oSWriter.WriteLine("<html>")
             oSWriter.WriteLine(vbTab & "<head>")
@@ -468,7 +468,7 @@ Public Class Preferences_SocialNetworking
             oSWriter.WriteLine(vbTab & vbTab & "</table>")
             oSWriter.WriteLine(vbTab & "</body>")
             oSWriter.WriteLine("</html>")
-            oSWriter.Close()
+            End Using
         Catch ex As Exception
             ' Construction never throws. On failure the object exists with an empty or partly
             ' loaded data set, and later calls return Nothing.
@@ -539,6 +539,7 @@ Public Class Preferences_SocialNetworking
                 LogError.Write(ex, "PreferencesDataSet:SetValue")
                 Return Nothing
             End If
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             'wait a few seconds then try once more
             Threading.Thread.Sleep(5000)
             Try
