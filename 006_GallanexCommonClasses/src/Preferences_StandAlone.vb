@@ -421,8 +421,8 @@ Public Class Preferences_StandAlone
                 SyncSubEntitiesDataSet(HostFramework, ds)
             End If
             ' A file with no CalendarSwitch column gets all five calendar columns at once,
-            ' since they are added as a set. This adding happens after the sync has already
-            ' saved, so the columns reach the file only when the caller saves.
+            ' since they are added as a set. The sync normally adds them before it saves;
+            ' this check covers a dataset the sync left without them.
             If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
                 ds.Tables("CustomViews").Columns.Add("CalendarSwitch", System.Type.GetType("System.Boolean"))
                 ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", System.Type.GetType("System.String"))
@@ -513,8 +513,15 @@ Public Class Preferences_StandAlone
             If ds.Tables("CustomViews") Is Nothing Then
                 MessageBox.Show(String.Concat("A preference file is corrupted and will be recreated : ", AppCustomViewsFolder & "CustomViews.xml"), NameOf(Preferences_StandAlone), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim FileNameandPath As String = AppCustomViewsFolder & "CustomViews.xml"
-                ds = CreateSubEntitiesDataset(FileNameandPath)
+                ds.Tables.Add(CreateSubEntitiesDataset(FileNameandPath).Tables("CustomViews").Copy())
 
+            End If
+            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", System.Type.GetType("System.Boolean"))
+                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", System.Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", System.Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", System.Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarDescription", System.Type.GetType("System.String"))
             End If
             Dim DataRowExists As Boolean = False
             Dim dr As DataRow

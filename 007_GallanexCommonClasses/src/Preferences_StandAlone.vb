@@ -460,9 +460,14 @@ Public Class Preferences_StandAlone
             If ds.Tables("CustomViews") Is Nothing Then
                 System.Windows.Forms.MessageBox.Show("A preference file is corrupted and will be recreated : " & AppCustomViewsFolder & "CustomViews.xml", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim file As String = AppCustomViewsFolder & "CustomViews.xml"
-                ' ds is passed ByVal, so the recreated dataset replaces ds only inside this
-                ' method; the caller keeps its own reference.
-                ds = Me.CreateSubEntitiesDataset(file)
+                ' ds is passed ByVal, so the recreated table is added to the caller's dataset.
+                ds.Tables.Add(Me.CreateSubEntitiesDataset(file).Tables("CustomViews").Copy())
+            End If
+            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
+                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
             End If
 
             'While we are syncronising the file, if we find an object we are looking for, we flag it here.

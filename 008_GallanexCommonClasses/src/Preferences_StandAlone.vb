@@ -386,8 +386,8 @@ Public Class Preferences_StandAlone
                 SyncSubEntitiesDataSet(HostFramework, ds)
 
             End If
-            ' Older files lack the calendar columns. All five are assumed missing together and are
-            ' added only in memory until the next save.
+            ' Older files lack the calendar columns. All five are assumed missing together; the sync
+            ' adds them before it saves, and this covers a dataset the sync left without them.
             If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
                 ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
                 ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", Type.GetType("System.String"))
@@ -465,8 +465,15 @@ Public Class Preferences_StandAlone
                 Windows.Forms.MessageBox.Show("A preference file is corrupted and will be recreated : " & AppCustomViewsFolder & "CustomViews.xml", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 Dim xml As String = AppCustomViewsFolder & "CustomViews.xml"
-                ' The rebuilt dataset replaces only this method's local reference.
-                ds = CreateSubEntitiesDataset(xml)
+                ' The rebuilt table is added to the caller's dataset, as ds is passed ByVal.
+                ds.Tables.Add(CreateSubEntitiesDataset(xml).Tables("CustomViews").Copy())
+            End If
+            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
+                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
+                ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
             End If
 
 
