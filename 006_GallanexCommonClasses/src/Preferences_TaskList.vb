@@ -62,6 +62,7 @@ Public Class Preferences_TaskList
         Get
             ' Same trailing-backslash rule. This setter creates no folder; the constructor
             ' does.
+            If String.IsNullOrEmpty(_PreferenceFolderShared) Then Return PreferenceFolder
             If Not _PreferenceFolderShared.EndsWith("\"c) Then _PreferenceFolderShared &= "\"c
             Return (_PreferenceFolderShared)
         End Get
@@ -413,6 +414,10 @@ Public Class Preferences_TaskList
                 UpgradePreferences.UpgradePreferencesToV12()
             End If
 
+            If Not Computer.FolderExists(sPreferenceFolder) AndAlso Computer.FolderExists(GetPreferencePath() & "\Task List Plus\") Then
+                Directory.CreateDirectory(sPreferenceFolder)
+                If Computer.CopyDirectory(GetPreferencePath() & "\Task List Plus\", sPreferenceFolder, False) Then Directory.Delete(GetPreferencePath() & "\Task List Plus\", True)
+            End If
             ' Must come first: the CurrentDatabaseName setter and every path below read
             ' PreferenceFolder, and its getter throws while the field is still unset. The
             ' setter also creates the folder.
@@ -461,15 +466,6 @@ Public Class Preferences_TaskList
 
             xmlFileNamePowerNotes = PreferenceFolder & "\PowerNotes.xml"
 
-            If Not Computer.FolderExists(PreferenceFolder) Then
-                Dim sOldName As String = GetPreferencePath() & "\Task List Plus\"
-                If Computer.FolderExists(sOldName) Then
-                    Directory.Move(sOldName, PreferenceFolder)
-                Else
-                    Directory.CreateDirectory(PreferenceFolder)
-                End If
-            End If
-
             ' On first run, or when the file was removed, the defaults are written before
             ' reading.
             If Not (File.Exists(AppConfigFilename)) Then CreateConfigXMlFile()
@@ -483,6 +479,7 @@ Public Class Preferences_TaskList
                     ' the file make this line throw.
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 Catch ex As Exception
+                    .Reset()
                     File.Delete(AppConfigFilename)
                     CreateConfigXMlFile()
                     .ReadXml(AppConfigFilename)
@@ -725,6 +722,7 @@ Public Class Preferences_TaskList
         Catch ex As Exception
             ' One retry after a second. Nothing is returned on this path even when the retry
             ' write works, and the new value stays in memory whether or not it reached disk.
+            Write(ex, "PreferencesDataSet:SetValue")
             Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

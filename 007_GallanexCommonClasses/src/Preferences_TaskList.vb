@@ -79,6 +79,7 @@ Public Class Preferences_TaskList
     End Property
     Public Property PreferenceFolderShared() As String
         Get
+            If String.IsNullOrEmpty(_PreferenceFolderShared) Then Return PreferenceFolder
             If Not _PreferenceFolderShared.EndsWith("\") Then
                 _PreferenceFolderShared &= "\"
             End If
@@ -419,6 +420,11 @@ Public Class Preferences_TaskList
     Public Sub New(ByVal sPreferenceFolder As String, ByVal sPreferenceFolderShared As String, ByVal CurrentDatabaseName As String, ByVal UniqueFolderName As String)
         Try
             ' Preference Folder in Windows User Data 
+            ' The old "Task List Plus" folder is copied in before the setter creates the folder.
+            If Not Utilities.Computer.FolderExists(sPreferenceFolder) AndAlso Utilities.Computer.FolderExists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Task List Plus\") Then
+                IO.Directory.CreateDirectory(sPreferenceFolder)
+                If Utilities.Computer.CopyDirectory(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Task List Plus\", sPreferenceFolder, False) Then IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Task List Plus\", True)
+            End If
             Me.PreferenceFolder = sPreferenceFolder
 
             AppLayoutFolder = PreferenceFolder & "\Column Layouts\"
@@ -466,20 +472,6 @@ Public Class Preferences_TaskList
             xmlFileNamePanelLayoutCalendarFactory = PreferenceFolder & "\PanelLayoutsCalendarFactory.V4.xml"
             xmlFileNamePowerNotes = PreferenceFolder & "\PowerNotes.xml"
 
-            ' See if we have any older stuff we can use that was from another program we made.
-            If Not Utilities.Computer.FolderExists(PreferenceFolder) Then
-                Dim oldPreferenceFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Task List Plus\"
-
-                If Utilities.Computer.FolderExists(oldPreferenceFolder) Then
-                    ' Directory.Move needs the target to be absent and on the same volume as
-                    ' the source. An IOException here falls to the outer Catch, and the config
-                    ' is then never loaded.
-                    IO.Directory.Move(oldPreferenceFolder, PreferenceFolder)
-                Else
-                    IO.Directory.CreateDirectory(PreferenceFolder)
-                End If
-            End If
-
             ' If we do not have the config file.. create it an empty one..
             If Not IO.File.Exists(AppConfigFilename) Then CreateConfigXMlFile()
             ' Try to import the raw data from the XML file directly into the table. 
@@ -495,6 +487,7 @@ Public Class Preferences_TaskList
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 Catch ex As Exception
                     ' The Raw data in the file is corrupt.
+                    .Reset()
                     IO.File.Delete(AppConfigFilename)
                     ' A file that cannot be read is replaced by the defaults, so every stored
                     ' preference is lost. If this second read fails too, the outer Catch logs
@@ -760,6 +753,7 @@ Public Class Preferences_TaskList
         Catch ex As Exception
             ' After a failed write it waits 3 seconds and tries once more. Nothing is returned
             ' whether or not that retry succeeds, so callers cannot tell the two cases apart.
+            Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

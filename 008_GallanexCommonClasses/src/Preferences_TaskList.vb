@@ -92,8 +92,8 @@ Public Class Preferences_TaskList
 
     Public Property PreferenceFolderShared() As String
         Get
-            ' Must be set before it is read. This is the case only when the constructor got a
-            ' non-empty shared root.
+            ' Falls back to the own folder when the constructor got no shared root.
+            If String.IsNullOrEmpty(Me._PreferenceFolderShared) Then Return Me.PreferenceFolder
             If Me._PreferenceFolderShared.EndsWith("\") = False Then Me._PreferenceFolderShared += "\"
             Return Me._PreferenceFolderShared
         End Get
@@ -443,6 +443,10 @@ Public Class Preferences_TaskList
     ''' </summary>
     Public Sub New(ByVal sPreferenceFolder As String, ByVal sPreferenceFolderShared As String, ByVal CurrentDatabaseName As String, ByVal UniqueFolderName As String)
         Try
+            If FolderExists(sPreferenceFolder) = False AndAlso FolderExists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Task List Plus\") Then
+                System.IO.Directory.CreateDirectory(sPreferenceFolder)
+                If CopyDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Task List Plus\", sPreferenceFolder, False) Then System.IO.Directory.Delete(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Task List Plus\", True)
+            End If
             Me.PreferenceFolder = sPreferenceFolder
             Me.AppLayoutFolder = Me.PreferenceFolder & "\Column Layouts\"
             Me.AppLookupFolder = Me.PreferenceFolder & "\Lookups\"
@@ -497,19 +501,6 @@ Public Class Preferences_TaskList
             ' PreferenceFolder later does not update them.
             Me.xmlFileNamePowerNotes = Me.PreferenceFolder & "\PowerNotes.xml"
 
-            ' If folder does not exist then create it
-            If FolderExists(Me.PreferenceFolder) = False Then
-
-                ' See if we are converting from the older forms product
-                Dim OldPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Task List Plus\"
-                If FolderExists(OldPath) Then
-                    Directory.Move(OldPath, Me.PreferenceFolder)
-                Else
-                    System.IO.Directory.CreateDirectory(Me.PreferenceFolder)
-                End If
-
-            End If
-
             ' Create the configFileName
             If System.IO.File.Exists(Me.AppConfigFilename) = False Then CreateConfigXMlFile()
 
@@ -533,6 +524,7 @@ Public Class Preferences_TaskList
                 ' Nothing.
                 System.IO.File.Delete(Me.AppConfigFilename)
                 CreateConfigXMlFile()
+                ds.Reset()
                 ds.ReadXml(Me.AppConfigFilename)
                 ds.Tables(0).PrimaryKey = New DataColumn() {ds.Tables(0).Columns("PreferenceName")}
             End Try
@@ -768,8 +760,8 @@ Public Class Preferences_TaskList
             Return Value
         Catch ex As Exception
             ' Reached for any failure above, including a failed write. It retries the whole
-            ' dataset once after 3 s. Nothing is returned whether or not the retry succeeds,
-            ' and only a failed retry is logged.
+            ' dataset once after 3 s. Nothing is returned whether or not the retry succeeds.
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(Me.AppConfigFilename)
