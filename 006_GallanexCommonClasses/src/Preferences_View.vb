@@ -214,19 +214,23 @@ Public Class Preferences_View
             ' Runs only when the new shared folder is first created. It copies "Contact.*" files
             ' from the flat "Toolkit\U1" folder and drops the entity prefix, so
             ' "Contact.Filters.xml" becomes "Filters.xml", the name FilterFileName uses. Existing
-            ' files are not overwritten, and a failed copy silently skips the files after it.
+            ' files are not overwritten, and a failed copy is logged and the other files still copied.
             Dim folder As Object = sPreferenceFolderShared & "\Gallanex\Toolkit\" & UniqueFolderName
             If Directory.Exists(CStr(folder)) Then
               Dim di As New System.IO.DirectoryInfo(CStr(folder))
               For Each oFile As FileInfo In di.GetFiles(EntityName & ".*")
                 Dim x = oFile.Name.Substring((EntityName & ".").Length)
-                oFile.CopyTo(Me.PreferenceFolderShared & x, False)
+                Try
+                  oFile.CopyTo(Me.PreferenceFolderShared & x, False)
+                Catch exCopy As Exception
+                  LogError.Write(exCopy, "PreferencesDataSet:New")
+                End Try
               Next
             End If
 
 
           Catch ex As Exception
-
+            LogError.Write(ex, "PreferencesDataSet:New")
           End Try
 
 
