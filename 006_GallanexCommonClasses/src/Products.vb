@@ -108,18 +108,23 @@ Public Class Products
                 arOldCustomFields.Add(ef)
             Next
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
-            ' The database stays locked for a schema change for as long as the modal dialog is
-            ' open.
-            HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
-            Dim dialog As Act.UI.Database.DefineFieldsDialog = New Act.UI.Database.DefineFieldsDialog(HostFramework, Act.UI.Database.DefineFieldsDialogMode.Edit, Act.Framework.RecordType.CustomEntity)
-            dialog.ShowDialog()
-            ' Failures to unlock or refresh the schema are swallowed, so the search for the new
-            ' field still runs.
             Try
-                HostFramework.Database.UnlockDatabase()
-                HostFramework.Fields.RefreshSchema()
-            Catch ex As Exception
+                ' The database stays locked for a schema change for as long as the modal dialog is
+                ' open.
+                HostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+                Using dialog As Act.UI.Database.DefineFieldsDialog = New Act.UI.Database.DefineFieldsDialog(HostFramework, Act.UI.Database.DefineFieldsDialogMode.Edit, Act.Framework.RecordType.CustomEntity)
+                    dialog.ShowDialog()
+                End Using
+                ' Failures to unlock or refresh the schema are swallowed, so the search for the new
+                ' field still runs.
+                Try
+                    HostFramework.Database.UnlockDatabase()
+                    HostFramework.Fields.RefreshSchema()
+                Catch ex As Exception
 
+                End Try
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
             '****************************************************************************************
@@ -174,15 +179,15 @@ Public Class Products
                 '# 120312 - Added CurrentLayoutFileNameandPath As String
 
                 frmEntityEdit = New frmEditProducts(HostApplication, HostFramework, ACTData.ACTTableName.TBL_PRODUCTS, Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.Edit, Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.Products, entitymanager, entitybindingsource, Nothing, Opportunity, Nothing, Nothing, gridex, prefsEntityView, prefsToolkit, CurrentLayoutFileNameandPath)
+                frmEditProducts = frmEntityEdit
 
 
             Else
                 frmEntityEdit = frmEditProducts
             End If
 
-            ' These settings go on the form that was passed in; a newly created form gets them in
-            ' the next block. The ByRef argument is never reassigned, so the caller's variable
-            ' does not receive a newly created form.
+            ' These settings go on the caller's form; a newly created form has already been
+            ' handed back through the ByRef argument, so the caller can reuse it.
             If Not frmEditProducts Is Nothing Then
                 frmEditProducts.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
                 frmEditProducts.AutoScroll = True
@@ -280,6 +285,7 @@ Public Class Products
                 Next
                 '#########################################################
                 frmSubEntityItemEdit = New frmSubEntityItemEditGallanexProducts(HostApplication, HostFramework, ACTData.ACTTableName.TBL_PRODUCTS, Gallanex.Common.Utilities.GallanexEnumorators.EntityViewMode.Edit, Gallanex.Common.Utilities.GallanexEnumorators.EntityTabMode.Products, entitymanager, entitybindingsource, Nothing, Opportunity, Nothing, Nothing, gridex, prefsEntityView, prefsToolkit, CurrentLayoutFileNameandPath)
+                frmSubEntityItemEditGallanexProducts = frmSubEntityItemEdit
 
 
             Else
@@ -479,7 +485,7 @@ Public Class Products
                     Caption = ef.Alias
                 End If
 
-                GridExFunctions.GridExColumnCreate(GridEx, ef.ACTFieldType, Gallanex.Common.Utilities.GallanexEnumorators.gridExSubentityPrefix.Productsvc, sColumnName, Caption, sHeader, lVisible, lUpdateCaption)
+                GridExFunctions.GridExColumnCreate(GridEx, ef.ACTFieldType, Gallanex.Common.Utilities.GallanexEnumorators.gridExSubentityPrefix.Productsvc, sColumnName, Caption, sHeader, VisibleCheck, lUpdateCaption)
 
             Next
 
@@ -1083,13 +1089,13 @@ Public Class Products
 
             For Each ef As CustomEntityFieldDescriptor In manager.GetCustomEntityFieldDescriptors
                 If Not ef.Alias Is Nothing Then
-                    If "Product " & sAliasName.ToUpper = ef.Alias.ToUpper Then
+                    If ("Product " & sAliasName).ToUpper = ef.Alias.ToUpper Then
                         Return ef
                     Else
                         Dim Dummy As String = "sDummyString"
                     End If
                 Else
-                    If "Product" & " " & sAliasName.ToUpper = ef.ColumnName.ToUpper Then
+                    If ("Product" & " " & sAliasName).ToUpper = ef.ColumnName.ToUpper Then
                         Return ef
                     Else
                         Dim Dummy As String = "sDummyString"

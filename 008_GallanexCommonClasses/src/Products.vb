@@ -47,10 +47,11 @@ Public Class Products
             'Lock the ACT! Database.
             HostFramework.Database.LockDatabase(DatabaseLockReason.SystemChanges)
 
-            Dim fieldsdlg As New Act.UI.Database.DefineFieldsDialog(HostFramework, Act.UI.Database.DefineFieldsDialogMode.Custom, Act.Framework.RecordType.OpportunityProducts)
+            Using fieldsdlg As New Act.UI.Database.DefineFieldsDialog(HostFramework, Act.UI.Database.DefineFieldsDialogMode.Custom, Act.Framework.RecordType.OpportunityProducts)
 
-            'Show the dialog.
-            fieldsdlg.ShowDialog()
+                'Show the dialog.
+                fieldsdlg.ShowDialog()
+            End Using
 
             'Unlock the ACT! database.
             Try
@@ -63,6 +64,7 @@ Public Class Products
             Catch ex As System.Exception
 
             End Try
+            Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
 
             'Step through the fields.
             For Each fdesc As CustomEntityFieldDescriptor In manager.GetCustomEntityFieldDescriptors
