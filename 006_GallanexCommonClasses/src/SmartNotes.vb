@@ -334,7 +334,7 @@ Public Class SmartNotes
 							Dim contactfieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = Nothing
 							contactfieldDescriptor = Contacts.GetContactFieldDescriptorByANY(ANYstring.Replace("<TBL_CONTACT.", "").Replace(">", ""), HostFramework)
 							If (contactfieldDescriptor IsNot Nothing) Then
-								If (contactfieldDescriptor.GetValue(subentityitem_New.GetContacts()(0)) IsNot Nothing) Then
+								If (subentityitem_New.GetContacts().Count > 0 AndAlso contactfieldDescriptor.GetValue(subentityitem_New.GetContacts()(0)) IsNot Nothing) Then
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, contactfieldDescriptor.GetValue(subentityitem_New.GetContacts()(0)).ToString())
 								Else
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, String.Empty)
@@ -346,7 +346,7 @@ Public Class SmartNotes
 							Dim companyfieldDescriptor As Act.Framework.Companies.CompanyFieldDescriptor = Nothing
 							companyfieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(ANYstring.Replace("<TBL_COMPANY.", "").Replace(">", ""), HostFramework)
 							If (companyfieldDescriptor IsNot Nothing) Then
-								If (companyfieldDescriptor.GetValue(subentityitem_New.GetCompanies()(0)) IsNot Nothing) Then
+								If (subentityitem_New.GetCompanies().Count > 0 AndAlso companyfieldDescriptor.GetValue(subentityitem_New.GetCompanies()(0)) IsNot Nothing) Then
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, companyfieldDescriptor.GetValue(subentityitem_New.GetCompanies()(0)).ToString())
 								Else
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, String.Empty)
@@ -358,7 +358,7 @@ Public Class SmartNotes
 							Dim groupfieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor = Nothing
 							groupfieldDescriptor = Groups.GetGroupFieldDescriptorByANY(ANYstring.Replace("<TBL_GROUP.", "").Replace(">", ""), HostFramework)
 							If (groupfieldDescriptor IsNot Nothing) Then
-								If (groupfieldDescriptor.GetValue(subentityitem_New.GetGroups()(0)) IsNot Nothing) Then
+								If (subentityitem_New.GetGroups().Count > 0 AndAlso groupfieldDescriptor.GetValue(subentityitem_New.GetGroups()(0)) IsNot Nothing) Then
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, groupfieldDescriptor.GetValue(subentityitem_New.GetGroups()(0)).ToString())
 								Else
 									pCustomEntityFieldDescriptor.SetValue(subentityitem_New, String.Empty)
@@ -372,11 +372,10 @@ Public Class SmartNotes
 							If (opportunityfieldDescriptor IsNot Nothing) Then
 								' Opportunity placeholders are resolved only when the host
 								' entry assembly version is above 12.0.0.0. On other hosts the
-								' placeholder text stays. GetOpportunities is invoked
-								' late-bound by name. The value comes from the first entry it
-								' returns, not from a linked opportunity.
+								' placeholder text stays. The value comes from the first
+								' opportunity in the list linked to the note.
 								If (System.Reflection.Assembly.GetEntryAssembly().GetName().Version > New Version(12, 0, 0, 0)) Then
-									Dim opportunityitem As Act.Framework.Opportunities.OpportunityList = CallByName(HostFramework.Opportunities, "GetOpportunities", CallType.Method, New Object() {Nothing})
+									Dim opportunityitem As Act.Framework.Opportunities.OpportunityList = cOpportunityList
 									Try
 										pCustomEntityFieldDescriptor.SetValue(subentityitem_New, opportunityfieldDescriptor.GetValue(opportunityitem(0)))
 									Catch ex As Exception

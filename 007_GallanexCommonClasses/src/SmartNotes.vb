@@ -319,8 +319,8 @@ Public Class SmartNotes
                     ' "<TBL_GROUP." or "<TBL_OPPORTUNITY." is a template. For example,
                     ' "<TBL_CONTACT.City>" becomes "City" after the prefix and every ">" are
                     ' removed, and the field takes that value from the first linked record.
-                    ' Any error, such as no contact being linked, is swallowed for that field
-                    ' alone, so the placeholder text stays and the loop moves on.
+                    ' With no linked record of that kind the field is emptied. Any other error is
+                    ' swallowed for that field alone, and the loop moves on.
                     Dim sv As String = CStr(CType(fd, MutableEntityFieldDescriptor).GetValue(subentityitem)) ' SUBENTITY FIELD
                     If Not sv Is Nothing Then
 
@@ -331,7 +331,7 @@ Public Class SmartNotes
                             If Not sfd Is Nothing Then ' CHECK FOR EMPTY FIELDDESCRIPTOR
                                 ' A linked field holding Nothing writes an empty string. Any
                                 ' other value is written as its ToString text.
-                                If Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetContacts(Nothing)(0)) Is Nothing Then
+                                If subentityitem.GetContacts(Nothing).Count > 0 AndAlso Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetContacts(Nothing)(0)) Is Nothing Then
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetContacts(Nothing)(0)).ToString()) ' PARENT ENTITY FIELD DATA
                                 Else
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, String.Empty)
@@ -343,7 +343,7 @@ Public Class SmartNotes
                             Dim sfd As Act.Framework.Companies.CompanyFieldDescriptor = Nothing
                             sfd = Companies.GetCompanyFieldDescriptorByANY(sv.Replace("<TBL_COMPANY.", "").Replace(">", ""), HostFramework)
                             If Not sfd Is Nothing Then ' CHECK FOR EMPTY FIELDDESCRIPTOR
-                                If Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetCompanies(Nothing)(0)) Is Nothing Then
+                                If subentityitem.GetCompanies(Nothing).Count > 0 AndAlso Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetCompanies(Nothing)(0)) Is Nothing Then
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetCompanies(Nothing)(0)).ToString()) ' PARENT ENTITY FIELD DATA
                                 Else
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, String.Empty)
@@ -355,7 +355,7 @@ Public Class SmartNotes
                             Dim sfd As Act.Framework.Groups.GroupFieldDescriptor = Nothing
                             sfd = Groups.GetGroupFieldDescriptorByANY(sv.Replace("<TBL_GROUP.", "").Replace(">", ""), HostFramework)
                             If Not sfd Is Nothing Then ' CHECK FOR EMPTY FIELDDESCRIPTOR
-                                If Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetGroups(Nothing)(0)) Is Nothing Then
+                                If subentityitem.GetGroups(Nothing).Count > 0 AndAlso Not CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetGroups(Nothing)(0)) Is Nothing Then
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, CType(sfd, MutableEntityFieldDescriptor).GetValue(subentityitem.GetGroups(Nothing)(0)).ToString()) ' PARENT ENTITY FIELD DATA
                                 Else
                                     CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, String.Empty)
@@ -368,8 +368,7 @@ Public Class SmartNotes
                             sfd = Opportunities.GetOpportunityFieldDescriptorByANY(sv.Replace("<TBL_OPPORTUNITY.", "").Replace(">", ""), HostFramework)
                             If Not sfd Is Nothing Then ' CHECK FOR EMPTY FIELDDESCRIPTOR
                                 If System.Reflection.Assembly.GetEntryAssembly.GetName.Version > New Version(12, 0, 0, 0) Then
-                                    Dim methodArgs(0) As Object : methodArgs(0) = Nothing
-                                    Dim r As OpportunityList = CallByName(HostFramework.Opportunities, "GetOpportunities", CallType.Method, methodArgs)
+                                    Dim r As OpportunityList = cOpportunityList
                                     Try
                                         CType(fd, MutableEntityFieldDescriptor).SetValue(subentityitem, CType(sfd, MutableEntityFieldDescriptor).GetValue(r(0))) ' PARENT ENTITY FIELD DATA
                                     Catch ex As Exception

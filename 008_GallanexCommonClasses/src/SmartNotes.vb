@@ -441,10 +441,9 @@ ByVal ShowDialog As Boolean) As Boolean
                             contactFD = Contacts.GetContactFieldDescriptorByANY(s.Replace("<TBL_CONTACT.", "").Replace(">", ""), HostFramework)
 
                             If Not (contactFD Is Nothing) Then
-                                ' The source is the first related contact. If that lookup throws,
-                                ' the Catch below leaves the map text in place. A Nothing value is
-                                ' written as an empty string.
-                                If Not (contactFD.GetValue(NewSubEntityItem.GetContacts(Nothing)(0))) Is Nothing Then
+                                ' The source is the first related contact. With none, or a Nothing
+                                ' value, an empty string is written.
+                                If NewSubEntityItem.GetContacts(Nothing).Count > 0 AndAlso Not (contactFD.GetValue(NewSubEntityItem.GetContacts(Nothing)(0))) Is Nothing Then
                                     f.SetValue(NewSubEntityItem, DirectCast(contactFD.GetValue(NewSubEntityItem.GetContacts(Nothing)(0)), Object).ToString)
                                 Else
                                     f.SetValue(NewSubEntityItem, String.Empty)
@@ -461,7 +460,7 @@ ByVal ShowDialog As Boolean) As Boolean
                             companyFD = Companies.GetCompanyFieldDescriptorByANY(s.Replace("<TBL_COMPANY.", "").Replace(">", ""), HostFramework)
 
                             If Not (companyFD Is Nothing) Then
-                                If Not (companyFD.GetValue(NewSubEntityItem.GetCompanies(Nothing)(0))) Is Nothing Then
+                                If NewSubEntityItem.GetCompanies(Nothing).Count > 0 AndAlso Not (companyFD.GetValue(NewSubEntityItem.GetCompanies(Nothing)(0))) Is Nothing Then
                                     f.SetValue(NewSubEntityItem, DirectCast(companyFD.GetValue(NewSubEntityItem.GetCompanies(Nothing)(0)), Object).ToString)
                                 Else
                                     f.SetValue(NewSubEntityItem, String.Empty)
@@ -477,7 +476,7 @@ ByVal ShowDialog As Boolean) As Boolean
                             groupFD = Groups.GetGroupFieldDescriptorByANY(s.Replace("<TBL_GROUP.", "").Replace(">", ""), HostFramework)
 
                             If Not (groupFD Is Nothing) Then
-                                If Not (groupFD.GetValue(NewSubEntityItem.GetGroups(Nothing)(0))) Is Nothing Then
+                                If NewSubEntityItem.GetGroups(Nothing).Count > 0 AndAlso Not (groupFD.GetValue(NewSubEntityItem.GetGroups(Nothing)(0))) Is Nothing Then
                                     f.SetValue(NewSubEntityItem, DirectCast(groupFD.GetValue(NewSubEntityItem.GetGroups(Nothing)(0)), Object).ToString)
                                 Else
                                     f.SetValue(NewSubEntityItem, String.Empty)
@@ -495,13 +494,8 @@ ByVal ShowDialog As Boolean) As Boolean
                             If Not (OpportunityFD Is Nothing) Then
                                 If System.Reflection.Assembly.GetEntryAssembly().GetName.Version > New Version(12, 0, 0, 0) Then
 
-                                    Dim param(0) As Object
-                                    param(0) = Nothing
-                                    Dim opportunityList As Act.Framework.Opportunities.OpportunityList
-                                    ' GetOpportunities is called by name with a single Nothing
-                                    ' argument, so the method is resolved at run time. The value
-                                    ' comes from the first item it returns.
-                                    opportunityList = DirectCast(CallByName(HostFramework.Opportunities, "GetOpportunities", CallType.Method, param), Act.Framework.Opportunities.OpportunityList)
+                                    ' The value comes from the first opportunity linked to the note.
+                                    Dim opportunityList As Act.Framework.Opportunities.OpportunityList = cOpportunityList
 
                                     Try
                                         f.SetValue(NewSubEntityItem, OpportunityFD.GetValue(opportunityList(0)))
