@@ -37,9 +37,8 @@ Public Class Spelling
                 For Each Dir As String In Directory.GetDirectories(DictionaryPath)
 
                     ' The culture comes from the first five characters of the folder name, e.g.
-                    ' "C:\Dict\en_US" gives "en-US". A shorter name throws here, and the catch
-                    ' below ends the loop for all remaining folders.
-                    Dim Culture As String = Dir.Substring(Dir.LastIndexOf("\") + 1, 5).Replace("_", "-")
+                    ' "C:\Dict\en_US" gives "en-US". A shorter name is used whole.
+                    Dim Culture As String = Dir.Substring(Dir.LastIndexOf("\") + 1, System.Math.Min(5, Dir.Length - Dir.LastIndexOf("\") - 1)).Replace("_", "-")
                     Dim AddDictionary As Boolean = True
 
                     'Add dictionary if not already loaded

@@ -37,9 +37,8 @@ Public Class Spelling
 
                 For Each sDir In Directory.GetDirectories(DictionaryPath)
                     ' The culture comes from the first five characters of each subfolder name,
-                    ' e.g. "...\en_US_extra" gives "en-US". A shorter name throws, and the shared
-                    ' Try then skips the remaining folders.
-                    culture = sDir.Substring(sDir.LastIndexOf("\") + 1, 5).Replace("_", "-")
+                    ' e.g. "...\en_US_extra" gives "en-US". A shorter name is used whole.
+                    culture = sDir.Substring(sDir.LastIndexOf("\") + 1, System.Math.Min(5, sDir.Length - sDir.LastIndexOf("\") - 1)).Replace("_", "-")
                     If True Then
                         PopulateSpellCheckerOpenOfficeDictionary(sDir, dictionaries, culture)
                     Else
