@@ -37,12 +37,12 @@ Public Class TabIndicators
             cRow = dtTabsTable.NewRow
             cRow.Item("TabName") = tabName
             cRow.Item("DisplayName") = DisplayName
-            cRow.Item("Status") = "FALSE"
+            cRow.Item("Status") = status
             cRow.Item("IndicatorColor") = ""
             cRow.Item("IndicatorStyle") = "GreenCircle"
             cRow.Item("IndicatorTotals") = False
 
-            cRow.Item("IndicatorImage") = String.Empty
+            cRow.Item("IndicatorImage") = DBNull.Value
 
 
             cRow.Item("Column") = String.Empty
@@ -95,7 +95,7 @@ Public Class TabIndicators
                     dtTabsTable.WriteXml(Preferences.CurrentDatabaseFolder & "\TabSettingsOpportunity.xml")
             End Select
 
-            ' A newly added row always gives False here, because Status was just set to FALSE.
+            ' A newly added row gives the status that was just stored.
             If cRow.Item("Status") = "TRUE" Then
                 Return True
             Else
@@ -666,7 +666,7 @@ Public Class TabIndicators
                         Dim memstr As New System.IO.MemoryStream(DirectCast(row.Item("IndicatorImage"), Byte()))
                         imageList.Images.Add(row.Item("TabName") + "_otherON", Image.FromStream(memstr))
 
-                        Dim bmp = DirectCast(Image.FromStream(memstr), Bitmap)
+                        Dim bmp = DirectCast(Image.FromStream(New System.IO.MemoryStream(DirectCast(row.Item("IndicatorImage"), Byte()))), Bitmap)
                         bmp = Gallanex.Common.Utilities.Images.Tint(bmp, Color.White, 0.3)
                         imageList.Images.Add(row.Item("TabName") + "_otherOFF", bmp)
                     Catch ex As Exception
@@ -682,10 +682,12 @@ Public Class TabIndicators
 
             For Each fs In ti_files
                 Try
-                    Using str As New System.IO.FileStream(fs.FullName, System.IO.FileMode.Open)
+                    Using str As New System.IO.FileStream(fs.FullName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
                         ' The key is the file name with ".jpg" or ".JPG" removed. A mixed-case
                         ' extension such as ".Jpg" stays in the key.
-                        imageList.Images.Add(fs.Name.Replace(".jpg", "").Replace(".JPG", ""), Image.FromStream(str))
+                        Using img As Image = Image.FromStream(str)
+                            imageList.Images.Add(fs.Name.Replace(".jpg", "").Replace(".JPG", ""), New Bitmap(img))
+                        End Using
                     End Using
                 Catch ex As Exception
 
