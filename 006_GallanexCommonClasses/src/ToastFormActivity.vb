@@ -53,6 +53,12 @@ Public Class ToastFormActivity
     Private Sub me_close() Handles Me.Closed
         ' Every Close, including those from Silence and Clear, reaches listeners through here.
         RaiseEvent ToastClosed(Me)
+        For Each t As Timer In {fadeInTimer, fadeOutTimer, lifeTimer, slideTimer, refreshTimerUI, snoozeTimer}
+            If t IsNot Nothing Then
+                t.Stop()
+                t.Dispose()
+            End If
+        Next
     End Sub
 
     Public Sub New(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, Preferences As Preferences_Impact, ByVal activity As Act.Framework.Activities.Activity)
@@ -101,8 +107,11 @@ Public Class ToastFormActivity
         Catch ex As Exception
         End Try
         ' Only the first contact of the activity is used, and RefreshUI reads the phone fields
-        ' from it. The list must hold at least one contact here.
-        contact = Me.HostFramework.Activities.ActivityContactsAsContactList(Me.activity, Nothing)(0)
+        ' from it. With no contact, contact stays Nothing.
+        Dim activityContacts = Me.HostFramework.Activities.ActivityContactsAsContactList(Me.activity, Nothing)
+        If activityContacts IsNot Nothing AndAlso activityContacts.Count > 0 Then
+            contact = activityContacts(0)
+        End If
 
         ' Each entry must match a case in GetSnoozeMinutes exactly. Index 0 is the resting entry
         ' the list returns to after every choice.
@@ -170,7 +179,7 @@ Public Class ToastFormActivity
             If fldPhone1 Is Nothing Then
                 lnkPhone1.Text = activity.ScheduledWithPhone
             Else
-                If (fldPhone1.GetValue(contact) IsNot Nothing) Then
+                If contact IsNot Nothing AndAlso fldPhone1.GetValue(contact) IsNot Nothing Then
                     lnkPhone1.Text = fldPhone1.DisplayName + ": " + fldPhone1.GetValue(contact)
                 Else
                     lnkPhone1.Text = fldPhone1.DisplayName & ": "
@@ -182,7 +191,7 @@ Public Class ToastFormActivity
             If fldPhone2 Is Nothing Then
                 lnkPhone2.Text = ""
             Else
-                If (fldPhone2.GetValue(contact) IsNot Nothing) Then
+                If contact IsNot Nothing AndAlso fldPhone2.GetValue(contact) IsNot Nothing Then
                     lnkPhone2.Text = fldPhone2.DisplayName + ": " + fldPhone2.GetValue(contact)
                 Else
                     lnkPhone2.Text = fldPhone2.DisplayName & ": "
@@ -193,7 +202,7 @@ Public Class ToastFormActivity
             If fldPhone3 Is Nothing Then
                 lnkPhone3.Text = ""
             Else
-                If (fldPhone3.GetValue(contact) IsNot Nothing) Then
+                If contact IsNot Nothing AndAlso fldPhone3.GetValue(contact) IsNot Nothing Then
                     lnkPhone3.Text = fldPhone3.DisplayName + ": " + fldPhone3.GetValue(contact)
                 Else
                     lnkPhone3.Text = fldPhone3.DisplayName & ": "
@@ -225,6 +234,7 @@ Public Class ToastFormActivity
                                                      webBrowser.Document.ExecCommand("SelectAll", False, Nothing)
                                                      webBrowser.Document.ExecCommand("Copy", False, Nothing)
                                                      rtb.Paste()
+                                                     webBrowser.Dispose()
                                                  End Sub
     End Sub
     ''' <summary>
@@ -285,9 +295,7 @@ Public Class ToastFormActivity
         Opacity -= FadeStep
         If Opacity <= 0.0 Then
             fadeOutTimer.Stop()
-            ' Close below also raises Closed, so me_close sends ToastClosed a second time on this
-            ' path; listeners get it twice when the toast fades out.
-            RaiseEvent ToastClosed(Me)
+            ' Close below raises Closed, so me_close sends ToastClosed on this path.
             Close()
         End If
     End Sub
