@@ -40,6 +40,12 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
     Private RefreshListDetailsEventHandler As EventHandler = Sub(sender As Object, e As EventArgs) GetValue()
     Private RefreshDetailsEventHandler As EventHandler = AddressOf Math_CurrentContactChanged
 
+    Private _unhookFieldChanged As Action
+
+    Private Function HookFieldChanged(Of T)(ByVal fields As T, ByVal unhook As Action(Of T)) As Action
+        Return Sub() unhook(fields)
+    End Function
+
     ''' <summary>
     ''' Re-hooks FieldChanged on the record that has just become current, for the table in
     ''' TableType. Removing first keeps one subscription if the same record is raised again. If
@@ -48,23 +54,29 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
     ''' </summary>
     Private Sub Math_CurrentContactChanged(ByVal sender As Object, ByVal e As EventArgs)
         Try
+            If _unhookFieldChanged IsNot Nothing Then _unhookFieldChanged()
+            _unhookFieldChanged = Nothing
             Select Case TableType
 
                 Case ACTData.ACTTableName.TBL_CONTACT
                     RemoveHandler HostApplication.ApplicationState.CurrentContact.Fields.FieldChanged, AddressOf Master_FieldChanged
                     AddHandler HostApplication.ApplicationState.CurrentContact.Fields.FieldChanged, AddressOf Master_FieldChanged
+                    _unhookFieldChanged = HookFieldChanged(HostApplication.ApplicationState.CurrentContact.Fields, Sub(f) RemoveHandler f.FieldChanged, AddressOf Master_FieldChanged)
 
                 Case ACTData.ACTTableName.TBL_COMPANY
                     RemoveHandler HostApplication.ApplicationState.CurrentCompany.Fields.FieldChanged, AddressOf Master_FieldChanged
                     AddHandler HostApplication.ApplicationState.CurrentCompany.Fields.FieldChanged, AddressOf Master_FieldChanged
+                    _unhookFieldChanged = HookFieldChanged(HostApplication.ApplicationState.CurrentCompany.Fields, Sub(f) RemoveHandler f.FieldChanged, AddressOf Master_FieldChanged)
 
                 Case ACTData.ACTTableName.TBL_GROUP
                     RemoveHandler HostApplication.ApplicationState.CurrentGroup.Fields.FieldChanged, AddressOf Master_FieldChanged
                     AddHandler HostApplication.ApplicationState.CurrentGroup.Fields.FieldChanged, AddressOf Master_FieldChanged
+                    _unhookFieldChanged = HookFieldChanged(HostApplication.ApplicationState.CurrentGroup.Fields, Sub(f) RemoveHandler f.FieldChanged, AddressOf Master_FieldChanged)
 
                 Case ACTData.ACTTableName.TBL_OPPORTUNITY
                     RemoveHandler HostApplication.ApplicationState.CurrentOpportunity.Fields.FieldChanged, AddressOf Master_FieldChanged
                     AddHandler HostApplication.ApplicationState.CurrentOpportunity.Fields.FieldChanged, AddressOf Master_FieldChanged
+                    _unhookFieldChanged = HookFieldChanged(HostApplication.ApplicationState.CurrentOpportunity.Fields, Sub(f) RemoveHandler f.FieldChanged, AddressOf Master_FieldChanged)
 
                 Case ACTData.ACTTableName.TBL_CUSTOM
 
@@ -383,14 +395,14 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
                 Me.SkinName = wiz.GetSkinName
                 Me.Properties.LookAndFeel.SkinName = Me.SkinName
 
-                ' The mask starts at OffColor whatever IsOn is. The Toggled handler picks the
-                ' on or off colour from the next flip onwards.
+                ' The mask starts at the colour for the current IsOn. The Toggled handler picks
+                ' the on or off colour from the next flip onwards.
                 If Me.SkinName = "Basic" Or Me.SkinName = String.Empty Then
                     Me.Properties.LookAndFeel.UseDefaultLookAndFeel = True
                     Me.Properties.LookAndFeel.SkinMaskColor = Color.White
                 Else
                     Me.Properties.LookAndFeel.UseDefaultLookAndFeel = False
-                    Me.Properties.LookAndFeel.SkinMaskColor = Me.OffColor
+                    Me.Properties.LookAndFeel.SkinMaskColor = If(Me.IsOn, Me.OnColor, Me.OffColor)
                 End If
                 Me.RunDesignerWizard = False
                 Me.Invalidate()
@@ -470,9 +482,10 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
                 ' Activity records are neither read nor written by this control.
                 Case ACTData.ACTTableName.TBL_ACTIVITY
             End Select
-            AddHandler Me.Toggled, AddressOf ToggleSwitch1_Toggled
         Catch ex As System.Exception
             Throw ex
+        Finally
+            AddHandler Me.Toggled, AddressOf ToggleSwitch1_Toggled
         End Try
     End Sub
 
@@ -482,15 +495,15 @@ Public Class ToggleSwitch : Inherits DevExpress.XtraEditors.ToggleSwitch
                 Case ACTData.ACTTableName.TBL_CONTACT
                     ' The incoming name is upper-cased and trimmed, but the descriptor Name is
                     ' compared as it is. A match only happens when Name is itself upper case
-                    ' with no padding. Each of these branches needs actDBFieldDescriptor to be
-                    ' set.
-                    If fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
+                    ' with no padding. Each of these branches does nothing when
+                    ' actDBFieldDescriptor is not set.
+                    If Me.actDBFieldDescriptor IsNot Nothing AndAlso fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
                 Case ACTData.ACTTableName.TBL_COMPANY
-                    If fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
+                    If Me.actDBFieldDescriptor IsNot Nothing AndAlso fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
                 Case ACTData.ACTTableName.TBL_GROUP
-                    If fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
+                    If Me.actDBFieldDescriptor IsNot Nothing AndAlso fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
                 Case ACTData.ACTTableName.TBL_OPPORTUNITY
-                    If fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
+                    If Me.actDBFieldDescriptor IsNot Nothing AndAlso fieldName.ToUpper.Trim = Me.actDBFieldDescriptor.Name Then Me.GetValue()
                 Case ACTData.ACTTableName.TBL_CUSTOM
                     ' For custom records any field change reloads the value, whatever its
                     ' name.
