@@ -62,7 +62,7 @@ Public Class UpgradePreferences
             'Copy Directory here
             CopyDirectory(GallanexImpactVersion10, GallanexImpactVersion12, False)
             If dirInfo.Exists Then
-               Dim fileNames As String() = Directory.GetFiles(GallanexImpactVersion12, "*v8*.*", SearchOption.AllDirectories)
+               Dim fileNames As String() = Directory.GetFiles(GallanexImpactVersion12, "*v10*.*", SearchOption.AllDirectories)
                For Each fileName In fileNames
                   Try
                      If Not File.Exists(fileName.Replace("v10", "V11")) Then
@@ -78,7 +78,7 @@ Public Class UpgradePreferences
             'Copy Directory here
             CopyDirectory(GallanexImpactVersion9, GallanexImpactVersion12, False)
             If dirInfo.Exists Then
-               Dim fileNames As String() = Directory.GetFiles(GallanexImpactVersion12, "*v8*.*", SearchOption.AllDirectories)
+               Dim fileNames As String() = Directory.GetFiles(GallanexImpactVersion12, "*v9*.*", SearchOption.AllDirectories)
                For Each fileName In fileNames
                   Try
                      If Not File.Exists(fileName.Replace("v9", "V11")) Then
