@@ -70,8 +70,11 @@ Public Class WzdButtonText
             If dlg.ShowDialog = DialogResult.OK Then
                 ' If the chosen file can't be opened or read as an image, the error is logged and
                 ' the preview image is left unchanged.
-                Using fs As IO.FileStream = New IO.FileStream(dlg.FileName, IO.FileMode.Open)
-                    uiBtnDesign.ImageOptions.Image = Image.FromStream(fs)
+                Using fs As IO.FileStream = New IO.FileStream(dlg.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                    Dim ms As New IO.MemoryStream()
+                    fs.CopyTo(ms)
+                    ms.Position = 0
+                    uiBtnDesign.ImageOptions.Image = Image.FromStream(ms)
                 End Using
             End If
         Catch ex As Exception
