@@ -80,6 +80,9 @@ Partial Public Class frmActEntityEditGallanex
     Friend Shared _Activity As Activity
     Private _RememberLastPosition As Boolean = True
     Private oDSMathFunctions As System.Data.DataSet = Nothing
+    <DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
     ''' <summary>
     ''' FormOpen is passed when the dialog is shown, and FormClose when it closes with OK or after a
     ''' successful save.
@@ -323,7 +326,9 @@ Partial Public Class frmActEntityEditGallanex
             If Not File.Exists(sFileNameAndPath) And File.Exists(sTemplates) Then
                 ' The template is copied under its own name, Contact_New.dly for a contact, which
                 ' need not match the stored layout name. The returned path switches to the copy.
-                IO.File.Copy(sTemplates, Computer.JustPath(sFileNameAndPath) & "\" & sEntityName & ".dly")
+                If Not File.Exists(Computer.JustPath(sFileNameAndPath) & "\" & sEntityName & ".dly") Then
+                    IO.File.Copy(sTemplates, Computer.JustPath(sFileNameAndPath) & "\" & sEntityName & ".dly")
+                End If
                 sFileNameAndPath = Computer.JustPath(sFileNameAndPath) & "\" & sEntityName & ".dly"
             End If
 
@@ -501,7 +506,10 @@ Partial Public Class frmActEntityEditGallanex
                 ' the block to make the icon handle.
                 Using fs As New FileStream(ShortcutIcon, FileMode.Open)
                     bm = DirectCast(Image.FromStream(fs), Bitmap)
-                    Me.Icon = Icon.FromHandle(bm.GetHicon())
+                    Dim hIcon As IntPtr = bm.GetHicon()
+                    Me.Icon = DirectCast(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+                    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                    bm.Dispose()
                 End Using
 
             End If
@@ -833,8 +841,12 @@ Partial Public Class frmActEntityEditGallanex
                             rGridLocation = Me.DesktopBounds
                             iGridLocation = Me.Location
 
+                            Dim iHeight As Integer = CInt(Preferences_Entity.GetValue(sKey & ".Height"))
+                            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                                iHeight += 24
+                            End If
                             Me.DesktopBounds = New Rectangle(CInt(Preferences_Entity.GetValue(sKey & ".X")), CInt(Preferences_Entity.GetValue(sKey & ".Y")), _
-                                                      CInt(Preferences_Entity.GetValue(sKey & ".Width")), CInt(Preferences_Entity.GetValue(sKey & ".Height")))
+                                                      CInt(Preferences_Entity.GetValue(sKey & ".Width")), iHeight)
                             Me.Location = New Point(CInt(Preferences_Entity.GetValue(sKey & ".X")), CInt(Preferences_Entity.GetValue(sKey & ".Y")))
                             ' Falls back to the previous bounds when the restored window is not
                             ' wholly inside one screen's working area.
@@ -1277,6 +1289,7 @@ Partial Public Class frmActEntityEditGallanex
                     End If
                     Dim blnIsformField As Boolean = False
                     Dim blIsFieldReadonly As Boolean = False
+                    Dim sBindingMember As String = String.Empty
                     Select Case HostTableName
                         Case ACTData.ACTTableName.TBL_CUSTOM
                             'Find any custom table fields here via the custom table interface 
@@ -1286,6 +1299,7 @@ Partial Public Class frmActEntityEditGallanex
                             If fd IsNot Nothing Then
                                 blnIsformField = True
                                 blIsFieldReadonly = fd.IsReadOnly
+                                sBindingMember = fd.Name
                             End If
                     End Select
 
@@ -1307,7 +1321,7 @@ Partial Public Class frmActEntityEditGallanex
                         ' A control that already has a binding keeps it, so binding the same
                         ' control again adds nothing.
                         If cControl.DataBindings.Count = 0 Then
-                            cControl.DataBindings.Add(New Binding(sPropertyName, HostApplication.ApplicationState.CurrentContactList, "TBL_CONTACT.BUSINESS_PHONE", True, DataSourceUpdateMode.OnValidation))
+                            cControl.DataBindings.Add(New Binding(sPropertyName, EntityBindingSource, sBindingMember, True, DataSourceUpdateMode.OnValidation))
                         End If
                     Else
                         'No call to databinding Garbage collector will dispose the of the control
@@ -2200,7 +2214,7 @@ Partial Public Class frmActEntityEditGallanex
                 ' and formula handlers.
                 UnBindControls()
                 Dim i As Control
-                For Each i In Me.Controls
+                For Each i In Me.Controls.Cast(Of Control)().ToList()
                     i.Dispose()
                 Next
                 Me.Controls.Clear()
