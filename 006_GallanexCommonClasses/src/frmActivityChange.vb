@@ -56,9 +56,9 @@ Public Class frmActivityChange
 
   Public ReadOnly Property SelectedEndDate() As DateTime
     Get
-      ' Adds the activity's original length from PopulateUI to the bare date. The duration box
-      ' only feeds SelectedDurationTimeSpan.
-      Return calDate.Value + SelectedTimeSpan
+      ' Adds the activity's original length from PopulateUI to the selected start date and time.
+      ' The duration box only feeds SelectedDurationTimeSpan.
+      Return SelectedStartDate + SelectedTimeSpan
 
     End Get
   End Property
@@ -429,13 +429,14 @@ Public Class frmActivityChange
                   New Act.Shared.Collections.SortCriteria(firstNameDescriptor, System.ComponentModel.ListSortDirection.Ascending)}
 
       ' Use these criteria in the call to GetContacts to return a contact list that is already sorted for us
-      Dim DialogObject As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(criterias), ContactList)
+      Using DialogObject As New Act.UI.Contacts.ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(criterias), ContactList)
       DialogObject.SelectedContactRequired = True
 
       ' On Cancel, the earlier contact list is kept.
       If DialogObject.ShowDialog = Windows.Forms.DialogResult.OK Then
         ContactList = DialogObject.SelectedContacts
       End If
+      End Using
 
       ' This refreshes the text even on Cancel, which keeps it in step with ContactList.
       txtAttachedContacts.Text = AttachedToText(ContactList)
@@ -451,8 +452,9 @@ Public Class frmActivityChange
   Private Sub cboDurationValue_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDurationValue.TextChanged
 
     ' Any typed or listed text reaches this line. If nothing numeric is left after stripping,
-    ' Convert.ToInt32 throws, and this handler has no Try.
-    Dim DurationTime As Integer = Convert.ToInt32(Utilities.Strings.StripNonNumeric(cboDurationValue.Text))
+    ' the earlier duration is kept.
+    Dim DurationTime As Integer
+    If Not Integer.TryParse(Utilities.Strings.StripNonNumeric(cboDurationValue.Text), DurationTime) Then Return
 
     ' Minutes above 59 carry into hours, so 90 gives 1:30:00.
     DurationTimeSpan = New TimeSpan(0, DurationTime, 0)
