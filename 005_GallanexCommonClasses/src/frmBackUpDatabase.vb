@@ -38,6 +38,11 @@ Public Class frmBackUpDatabase
                 txtPassword1.Focus()
                 Return
             End If
+            If txtPassword1.Text.Trim() = "" Then
+                MessageBox.Show("Password cannot be blank!", "Password", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+                txtPassword1.Focus()
+                Return
+            End If
         End If
 
         If File.Exists(txtFileName.Text) Then

@@ -48,6 +48,15 @@ Public Class frmBackUpDatabase
 
             End If
 
+            If Me.txtPassword1.Text.Trim = "" Then
+
+                MessageBox.Show("Password cannot be blank!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                txtPassword1.Focus()
+
+                Exit Sub
+
+            End If
+
         End If
 
         ' An empty path never exists, so it skips this prompt.

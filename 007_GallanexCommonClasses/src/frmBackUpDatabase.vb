@@ -26,10 +26,15 @@ Public Class frmBackUpDatabase
 
   Private Sub uiBtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnOK.Click
     If chkPassWordProtectFile.CheckState = CheckState.Checked Then
-      ' Both sides are trimmed, so passwords differing only in outer spaces count as equal, and
-      ' two blank boxes pass.
+      ' Both sides are trimmed, so passwords differing only in outer spaces count as equal. A
+      ' blank password is refused below.
       If txtPassword1.Text.Trim <> txtPassword2.Text.Trim Then
         MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        txtPassword1.Focus()
+        Return
+      End If
+      If txtPassword1.Text.Trim = "" Then
+        MessageBox.Show("Password cannot be blank!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
         txtPassword1.Focus()
         Return
       End If
