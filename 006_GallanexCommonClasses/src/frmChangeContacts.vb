@@ -118,6 +118,7 @@ Public Class frmChangeContacts
             If NewPicker.ShowDialog = DialogResult.OK Then
                 ContactList = NewPicker.SelectedContacts
             End If
+            NewPicker.Dispose()
 
             txtAttachedContacts.Text = AttachedToText(ContactList)
 
@@ -148,6 +149,7 @@ Public Class frmChangeContacts
             If NewPicker.ShowDialog = DialogResult.OK Then
                 ContactListAdd = NewPicker.SelectedContacts
             End If
+            NewPicker.Dispose()
 
             txtAddContacts.Text = AttachedToText(ContactListAdd)
 
