@@ -226,7 +226,7 @@ Partial Public Class frmEditProducts
                     End If
 
                     ' This match is case-sensitive, unlike the upper-cased matches below. "TOTAL"
-                    ' fills ctrTotal but stays enabled.
+                    ' is disabled below, where it fills ctrTotal.
                     If strField = "Total" Or strField = "Subtotal" Or strField = "EXTENDED_AMT" Then
                         cControl.Enabled = False
                     End If
@@ -264,6 +264,7 @@ Partial Public Class frmEditProducts
 
                     If strField = "Total".ToUpper Or strField = "Subtotal".ToUpper Or strField = "EXTENDED_AMT".ToUpper Or CType(Me.EntityManagerOpportunityProduct, CustomEntityManager(Of OpportunityProduct)).GetCustomEntityFieldDescriptor("TBL_PRODUCTSERVICE.EXTENDEDAMT", True).DisplayName.ToUpper = strField.ToUpper Then
                         ctrTotal = cControl
+                        cControl.Enabled = False
                     End If
 
                 End If

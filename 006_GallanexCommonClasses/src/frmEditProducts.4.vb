@@ -267,6 +267,7 @@ Partial Public Class frmEditProducts
                       cResult = "EXTENDED_AMT".ToUpper Or _
                       EntityManagerOpportunityProduct.GetCustomEntityFieldDescriptor("TBL_PRODUCTSERVICE.EXTENDEDAMT", True).DisplayName.ToUpper = cResult.ToUpper Then
                         ctrTotal = cControl
+                        cControl.Enabled = False
                     End If
                 End If
             End If
@@ -276,7 +277,12 @@ Partial Public Class frmEditProducts
                 Next
             End If
         Catch exReadOnly As MutableEntityMetaDataArgumentException
-            CObj(cControl).ReadOnly = False
+            If TypeDescriptor.GetProperties(cControl)("ReadOnly") IsNot Nothing Then
+                TypeDescriptor.GetProperties(cControl)("ReadOnly").SetValue(cControl, False)
+            End If
+            For Each cx As Control In cControl.Controls
+                BindControl(cx)
+            Next
             Exit Sub
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
