@@ -351,8 +351,8 @@ Public Class frmEntityDefine
 
                ''This code will remove the RELATIONSHIPS table from being modified 
 
-               For Each cEndDescriptor As CustomEntityDescriptor In uicboCustomTables.Items
-                  If cEndDescriptor.Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
+               For Each cEndDescriptor As Object In uicboCustomTables.Items
+                  If TypeOf cEndDescriptor Is CustomEntityDescriptor AndAlso CType(cEndDescriptor, CustomEntityDescriptor).Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
                      uicboCustomTables.Items.Remove(cEndDescriptor)
                      ' Exit For right after Remove is required; going on enumerating the items
                      ' after changing them would throw.
@@ -407,11 +407,11 @@ Public Class frmEntityDefine
 
             Dim i9 As Integer = 0
 
-            For Each cItem As CustomEntityDescriptor In uicboCustomTables.Items
+            For Each cItem As Object In uicboCustomTables.Items
 
                ' Names compare case-insensitively. i9 becomes the position restored when the
                ' handler is reattached.
-               If cItem.Name.ToUpper = EntityDescriptor.Name.ToUpper Then
+               If TypeOf cItem Is CustomEntityDescriptor AndAlso CType(cItem, CustomEntityDescriptor).Name.ToUpper = EntityDescriptor.Name.ToUpper Then
                   uicboCustomTables.SelectedIndex = i9
 
                   iLastCustomViewPosition = i9
@@ -615,7 +615,9 @@ Public Class frmEntityDefine
             ' Button2 makes No the default for this destructive prompt.
             If MessageBox.Show(ubuf, "Impact Suite".ToUpper, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                Dim FieldDescriptor As CustomEntityFieldDescriptor = Nothing
-               FieldDescriptor = GridEX1.GetRow.DataRow.Item("FieldDescriptor")
+               If Not GridEX1.GetRow.DataRow.Item("FieldDescriptor") Is DBNull.Value Then
+                  FieldDescriptor = GridEX1.GetRow.DataRow.Item("FieldDescriptor")
+               End If
                If FieldDescriptor Is Nothing Then
 
                   If MessageBox.Show("You do not have field level security to modify this field. Do you want to change field level security now?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -628,12 +630,16 @@ Public Class frmEntityDefine
                Cursor.Current = Cursors.WaitCursor
 
                DescriptorBaseManager.SuspendNotification()
-               If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, FieldDescriptor) Then
-                  ' RefreshGUI rebuilds dsStructure again with the system-field filter, so this
-                  ' value is replaced straight away.
-                  dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
-                  RefreshGUI()
-               End If
+               Try
+                  If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, FieldDescriptor) Then
+                     ' RefreshGUI rebuilds dsStructure again with the system-field filter, so this
+                     ' value is replaced straight away.
+                     dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
+                     RefreshGUI()
+                  End If
+               Finally
+                  DescriptorBaseManager.ResumeNotification()
+               End Try
                Cursor.Current = CurrCursor
             End If
          Else
@@ -1207,7 +1213,7 @@ Public Class frmEntityDefine
             Dim newPath As String = JustPath(sfd.FileName) & "\"
 
 
-            If Not NewName.ToUpper.StartsWith(EntityDescriptor.Name.ToString.ToString & ".") Or NewName.ToUpper.StartsWith(EntityDescriptor.Name.ToString.ToString & ".dly") Then
+            If Not NewName.ToUpper.StartsWith(EntityDescriptor.Name.ToString.ToUpper & ".") Or NewName.ToUpper.StartsWith(EntityDescriptor.Name.ToString.ToUpper & ".DLY") Then
                '' If the begining of the file does not have the TABLENAME. then put it in
                ov = newPath & ProperCase(EntityDescriptor.Name) & "." & NewName
             Else
@@ -1221,6 +1227,7 @@ Public Class frmEntityDefine
                Dim ViewPref As New Preferences_View(ViewPath, ClientPath, HostFramework.CurrentDatabase, EntityDescriptor.Name, True, String.Empty)
 
                Dim aForm As New frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, EntityViewMode.Item, EntityTabMode.All, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, ViewPref, Preferences, ov)
+               aForm.Dispose()
                aForm = Nothing
 
             End If

@@ -233,8 +233,8 @@ Public Class frmEntityDefine
                 End If
                 'make the relation not visible, relation should only be visible to designers
                 If System.IO.File.Exists(LogError.DisplayErrorsFileName) = False Then
-                    For Each item As CustomEntityDescriptor In uicboCustomTables.Items
-                        If item.Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
+                    For Each item As Object In uicboCustomTables.Items
+                        If TypeOf item Is CustomEntityDescriptor AndAlso CType(item, CustomEntityDescriptor).Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
                             uicboCustomTables.Items.Remove(item)
                             ' Exit For must follow Remove directly, because continuing a For Each
                             ' over a collection that has just changed throws.
@@ -281,8 +281,8 @@ Public Class frmEntityDefine
             If Not Me.EntityDescriptor Is Nothing Then
                 'find the table in the list and reset the index
                 Dim i3 As Integer = 0
-                For Each cItem As CustomEntities.CustomEntityDescriptor In uicboCustomTables.Items
-                    If cItem.Name.ToUpper = Me.EntityDescriptor.Name.ToUpper Then
+                For Each cItem As Object In uicboCustomTables.Items
+                    If TypeOf cItem Is CustomEntities.CustomEntityDescriptor AndAlso CType(cItem, CustomEntities.CustomEntityDescriptor).Name.ToUpper = Me.EntityDescriptor.Name.ToUpper Then
                         uicboCustomTables.SelectedIndex = i3
                         i1 = i3
                         Exit For
@@ -447,7 +447,9 @@ Public Class frmEntityDefine
                 ' The default button is No.
                 If MessageBox.Show(sMessage, "Impact Suite".ToUpper, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = MsgBoxResult.Yes Then
                     Dim cFieldDescriptor As CustomEntities.CustomEntityFieldDescriptor = Nothing
-                    cFieldDescriptor = GridEX1.GetRow.DataRow.item("FieldDescriptor")
+                    If Not GridEX1.GetRow.DataRow.item("FieldDescriptor") Is DBNull.Value Then
+                        cFieldDescriptor = GridEX1.GetRow.DataRow.item("FieldDescriptor")
+                    End If
                     If cFieldDescriptor Is Nothing Then
                         If MessageBox.Show("You do not have field level security to modify this field. Do you want to change field level security now?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                             FieldSecurity()
@@ -456,12 +458,16 @@ Public Class frmEntityDefine
                         Dim cur As Cursor = Cursor.Current
                         Cursor.Current = Cursors.WaitCursor
                         Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
-                        If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, cFieldDescriptor) Then
-                            ' RefreshGUI rebuilds dsStructure again with the system-field filter,
-                            ' so this set is replaced before the grid binds.
-                            dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
-                            RefreshGUI()
-                        End If
+                        Try
+                            If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, cFieldDescriptor) Then
+                                ' RefreshGUI rebuilds dsStructure again with the system-field filter,
+                                ' so this set is replaced before the grid binds.
+                                dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
+                                RefreshGUI()
+                            End If
+                        Finally
+                            Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                        End Try
                         Cursor.Current = cur
                     End If
                 End If
@@ -952,6 +958,7 @@ Public Class frmEntityDefine
                     ' Only the constructor runs and the form is never shown. The designer below
                     ' opens only if a file now exists at cFileName.
                     Dim frmcustomview As New frmSubEntityItemEditGallanex(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, GallanexEnumorators.EntityViewMode.Edit, GallanexEnumorators.EntityTabMode.Layout, Me.EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, PreferencesView, Preferences, cFileName)
+                    frmcustomview.Dispose()
                     frmcustomview = Nothing
 
                 End If
