@@ -141,7 +141,7 @@ Public Class frmEntityDefineInterfaceOptions
         Try
             ' Only changed values go through CustomSubEntity. The row column is updated alongside
             ' so both agree.
-            If Not EntityDescriptor.Description.ToString = txtDescription.Text.ToString Then
+            If Not EntityDescriptor.Description = txtDescription.Text.ToString Then
                 Call CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
 
                 drEntity.Item("Description") = txtDescription.Text
@@ -168,6 +168,8 @@ Public Class frmEntityDefineInterfaceOptions
             drEntity.Item("CalendarDescription") = cboLabel.Text
 
         Catch ex As Exception
+            LogError.Write(ex, "uibtnSave_Click")
+            Me.DialogResult = DialogResult.None
         End Try
 
     End Sub

@@ -194,8 +194,8 @@ Public Class frmEntityDefineInterfaceOptions
     End Sub
 
     ''' <summary>
-    ''' uibtnSave has DialogResult Yes, so the form closes after this runs. Any exception stops the
-    ''' remaining assignments without a message, and the form still returns Yes.
+    ''' uibtnSave has DialogResult Yes, so the form closes after this runs. An exception stops the
+    ''' remaining assignments, shows a message and keeps the form open.
     ''' </summary>
     Private Sub uibtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uibtnSave.Click
 
@@ -230,6 +230,7 @@ Public Class frmEntityDefineInterfaceOptions
         Catch ex As Exception
             LogError.Write(ex, "uibtnSave_Click")
             MessageBox.Show("The table settings could not be saved." & vbCr & vbCr & ex.Message, "Gallanex.UI.Impact", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Me.DialogResult = DialogResult.None
         End Try
 
     End Sub

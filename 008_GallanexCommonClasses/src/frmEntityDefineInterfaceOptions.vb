@@ -133,7 +133,7 @@ Public Class frmEntityDefineInterfaceOptions
     Private Sub uibtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uibtnSave.Click
         Try
             ' The framework is called only when the text actually changed.
-            If EntityDescriptor.Description.ToString <> txtDescription.Text.ToString Then
+            If EntityDescriptor.Description <> txtDescription.Text.ToString Then
                 CustomSubEntity.UpdateDescription(HostFramework, EntityDescriptor, txtDescription.Text)
                 drEntity("Description") = txtDescription.Text
             End If
@@ -151,6 +151,8 @@ Public Class frmEntityDefineInterfaceOptions
             drEntity("CalendarEndDate") = cboEndDate.Text
             drEntity("CalendarDescription") = cboLabel.Text
         Catch ex As Exception
+            LogError.Write(ex, "uibtnSave_Click")
+            Me.DialogResult = DialogResult.None
         End Try
     End Sub
 
