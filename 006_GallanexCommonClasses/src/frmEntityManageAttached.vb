@@ -200,7 +200,7 @@ Public Class frmEntityManageAttached
             ' x_pos has no initializer, so it keeps its value between loop passes and adds up the
             ' widths. With widths 130 and 100, lines are drawn at x = 131 and 231.
             x_pos += Me.DataGridView1.Columns(index).Width
-            e.Graphics.DrawLine(New System.Drawing.Pen(SystemColors.ControlLight), x_pos + 1, 0, x_pos + 1, Me.DataGridView1.Height)
+            e.Graphics.DrawLine(System.Drawing.SystemPens.ControlLight, x_pos + 1, 0, x_pos + 1, Me.DataGridView1.Height)
         Next
 
     End Sub
@@ -360,16 +360,13 @@ Public Class frmEntityManageAttached
             Select Case Me.TableType
                 Case ACTData.ACTTableName.TBL_CONTACT
 
-                    ' The list is loaded from the record only when no earlier action has filled
-                    ' ContactList. Otherwise the count in the message comes from the last list
-                    ' held.
-                    If Me.ContactList Is Nothing Then
-                        Me.ContactList = Me.SubEntityItem.GetContacts(Nothing)
-                    End If
+                    ' The list is loaded from the record each time, so the count in the message
+                    ' matches the attached set.
+                    Me.ContactList = Me.SubEntityItem.GetContacts(Nothing)
 
                     Dim msg As String = "Replace the exising contact with a new contact?"
 
-                    If Me.ContactList Is Nothing Then
+                    If Me.ContactList Is Nothing OrElse Me.ContactList.Count = 0 Then
                         msg = "No contacts attached. Add a new contact?"
                     Else
                         ' The default message covers exactly one contact; counts above one are
@@ -390,13 +387,11 @@ Public Class frmEntityManageAttached
 
                 Case ACTData.ACTTableName.TBL_COMPANY
 
-                    If Me.CompanyList Is Nothing Then
-                        Me.CompanyList = Me.SubEntityItem.GetCompanies(Nothing)
-                    End If
+                    Me.CompanyList = Me.SubEntityItem.GetCompanies(Nothing)
 
                     Dim msg As String = "Replace the exising company with a new company?"
 
-                    If Me.CompanyList Is Nothing Then
+                    If Me.CompanyList Is Nothing OrElse Me.CompanyList.Count = 0 Then
                         msg = "No companies attached. Add a new company?"
                     Else
                         ' The default message covers exactly one company; counts above one are
@@ -455,8 +450,10 @@ Public Class frmEntityManageAttached
                     If c IsNot Nothing Then
                         c.Update()
                         CustomSubEntity.AddCompanyToEntity(Me.HostFramework, Me.SubEntityItem, c)
+                        Dim cfd As CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByDataMember(Me.HostFramework, "TBL_COMPANY.NAME")
+                        If cfd Is Nothing Then cfd = Companies.GetCompanyFieldDescriptorByDisplayName(Me.HostFramework, "Company")
                         Dim cList(0) As Act.Shared.Collections.SortCriteria
-                        cList(0) = New Act.Shared.Collections.SortCriteria(Me.HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.LASTNAME", True), ListSortDirection.Ascending)
+                        cList(0) = New Act.Shared.Collections.SortCriteria(cfd, ListSortDirection.Ascending)
                         Me.CompanyList = Companies.CompanyEdit(Me.HostApplication, Me.HostFramework, Me.SubEntityItem.GetCompanies(cList), c)
                         Me.SubEntityItem.SetCompanies(Me.CompanyList)
                     End If
