@@ -29,15 +29,13 @@ Public Class frmEntitySettingsSyncUpdate
 
             If ACTData.CanUserModifyDatabase(Me.HostFramework) = True Then
 
-                ' The old sync file is deleted before zipping, so a failed zip leaves no sync file
-                ' at all rather than the previous one.
-                If IO.File.Exists(RemoteZipFileName) Then
-                    IO.File.Delete(RemoteZipFileName)
-                End If
-
-                ' The backup copy is made only after a successful zip, and it overwrites any
-                ' earlier backup.
-                If ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, RemoteZipFileName, String.Empty) Then
+                ' The zip is built in a temporary file, so a failed zip leaves the previous sync
+                ' file in place. The backup copy is made only after a successful zip, and it
+                ' overwrites any earlier backup.
+                Dim TempZipFileName As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() + ".zip")
+                If ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, TempZipFileName, String.Empty) Then
+                    If IO.File.Exists(RemoteZipFileName) Then IO.File.Delete(RemoteZipFileName)
+                    IO.File.Move(TempZipFileName, RemoteZipFileName)
                     'save a copy to backup as well
                     IO.File.Copy(RemoteZipFileName, BackupZipFileName, True)
 

@@ -20,10 +20,12 @@ Public Class frmEntitySettingsSyncUpdate
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                ' The old sync zip is deleted before zipping, so if zipping fails the previous
-                ' sync file is already gone and the backup keeps its old contents.
-                If System.IO.File.Exists(RemoteZipFileName) Then System.IO.File.Delete(RemoteZipFileName)
-                If ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, RemoteZipFileName, String.Empty) Then
+                ' The zip is built in a temporary file first, so if zipping fails the previous
+                ' sync file is left in place and the backup keeps its old contents.
+                Dim TempZipFileName As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetRandomFileName() + ".zip")
+                If ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, TempZipFileName, String.Empty) Then
+                    If System.IO.File.Exists(RemoteZipFileName) Then System.IO.File.Delete(RemoteZipFileName)
+                    System.IO.File.Move(TempZipFileName, RemoteZipFileName)
                     ' Runs only after a successful zip and overwrites the earlier backup, so the
                     ' backup matches the new sync file.
                     System.IO.File.Copy(RemoteZipFileName, BackupZipFileName, True)

@@ -38,13 +38,12 @@ Public Class frmEntitySettingsSyncUpdate
 
             If ACTData.CanUserModifyDatabase(Me.HostFramework) Then
 
-                ' The old sync zip is deleted first, so it is gone even if zipping then fails.
-                If File.Exists(Me.RemoteZipFileName) Then
-                    File.Delete(Me.RemoteZipFileName)
-                End If
-
-                Dim boolCheck As Boolean = ZipUtil.ZipFiles(Me.Preferences.PreferenceFolderShared, Me.RemoteZipFileName, String.Empty)
+                ' The zip is built in a temporary file, so the old sync zip stays if zipping fails.
+                Dim TempZipFileName As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".zip")
+                Dim boolCheck As Boolean = ZipUtil.ZipFiles(Me.Preferences.PreferenceFolderShared, TempZipFileName, String.Empty)
                 If boolCheck Then
+                    If File.Exists(Me.RemoteZipFileName) Then File.Delete(Me.RemoteZipFileName)
+                    File.Move(TempZipFileName, Me.RemoteZipFileName)
 
                     ' The backup is copied from the new sync zip only after zipping succeeds,
                     ' replacing any earlier backup.

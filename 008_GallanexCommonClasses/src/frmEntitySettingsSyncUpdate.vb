@@ -30,15 +30,11 @@ Public Class frmEntitySettingsSyncUpdate
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
             If ACTData.CanUserModifyDatabase(HostFramework) Then
-                ' delete sync zip file
-                If IO.File.Exists(RemoteZipFileName) = True Then
-                    ' Removing the old archive first means a locked file throws here, before
-                    ' zipping starts. The exception is caught below and nothing is rebuilt.
-                    IO.File.Delete(RemoteZipFileName)
-                End If
-
-                ' update zip file
-                If Utilities.Zip.ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, RemoteZipFileName, String.Empty) Then
+                ' update zip file in a temporary file, so a failed zip leaves the old sync file
+                Dim TempZipFileName As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() + ".zip")
+                If Utilities.Zip.ZipUtil.ZipFiles(Preferences.PreferenceFolderShared, TempZipFileName, String.Empty) Then
+                    If IO.File.Exists(RemoteZipFileName) = True Then IO.File.Delete(RemoteZipFileName)
+                    IO.File.Move(TempZipFileName, RemoteZipFileName)
                     ' copt zip file to backup folder
                     System.IO.File.Copy(RemoteZipFileName, BackupZipFileName, True)
 
