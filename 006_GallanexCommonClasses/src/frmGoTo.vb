@@ -80,6 +80,8 @@ Public Class frmGoTo
         Try
             Me.Preferences = Preferences
             LoadPreferences()
+            UpdateFields()
+            UpdateCriteria()
         Catch ex As Exception
             Utilities.LogError.Write(ex, "LoadPreferences")
         End Try
@@ -130,6 +132,7 @@ Public Class frmGoTo
             ' The index is stored as text and read back by LoadPreferences.
             Preferences.SetValue("Lookup.Options.SelectedTable", cboLookupTables.SelectedIndex.ToString)
             Call UpdateFields()
+            Call UpdateCriteria()
         Catch ex As Exception
             Utilities.LogError.Write(ex, "cboLookupTables_SelectedIndexChanged")
         End Try
@@ -273,8 +276,8 @@ Public Class frmGoTo
                 For Each item As CustomEntityFieldDescriptor In cboTableFields.Items
 
                     ' The preference key is the table display name plus ".NavBar.LookupField", and
-                    ' the match ignores case. DBFieldDescriptor changes here only when a saved
-                    ' name matches. Otherwise it keeps its previous value.
+                    ' the match ignores case. DBFieldDescriptor is set from the final selection
+                    ' below.
                     If item.DisplayName.ToUpper = Preferences.GetValue(cboLookupTables.SelectedItem.ToString & ".NavBar.LookupField").ToUpper Then
                         cboTableFields.SelectedItem = item
                         Me.DBFieldDescriptor = cboTableFields.SelectedItem
@@ -285,6 +288,7 @@ Public Class frmGoTo
 
             ''select first value
             If Me.cboTableFields.SelectedItem Is Nothing Then Me.cboTableFields.SelectedIndex = 0
+            Me.DBFieldDescriptor = cboTableFields.SelectedItem
 
 
         Catch ex As Exception
