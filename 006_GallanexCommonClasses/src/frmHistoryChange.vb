@@ -35,7 +35,7 @@ Public Class frmHistoryChange
 
     Public ReadOnly Property SelectedStartDate() As Date
         Get
-            Return calDate.Value
+            Return calDate.Value.Date + CalcboTime.Value.TimeOfDay
         End Get
     End Property
 
@@ -43,7 +43,7 @@ Public Class frmHistoryChange
         Get
             ' End is the start value plus the duration, e.g. a 9:00 start with "1 Hr 30 Min" gives
             ' 10:30.
-            Return calDate.Value + Me.SelectedTimeSpan
+            Return Me.SelectedStartDate + Me.SelectedTimeSpan
         End Get
     End Property
     Public ReadOnly Property SelectedTimeSpan() As TimeSpan
