@@ -327,7 +327,11 @@ Public Class Preferences_Calendar
                 ' ends in a backslash yields a doubled separator, for example
                 ' "S:\\Gallanex\Calendar\".
                 PreferenceFolderShared = sPreferenceFolderShared & "\Gallanex\Calendar\"
-                If Not Computer.FolderExists(PreferenceFolderShared) Then Directory.CreateDirectory(PreferenceFolderShared)
+                Try
+                    If Not Computer.FolderExists(PreferenceFolderShared) Then Directory.CreateDirectory(PreferenceFolderShared)
+                Catch ex As Exception
+                    LogError.Write(ex, "PreferencesDataSet:New")
+                End Try
             End If
 
             xmlFileNameBaseLayout = "BaseLayout.Layout"
@@ -358,6 +362,7 @@ Public Class Preferences_Calendar
                     ' table.
                     File.Delete(AppConfigFilename)
                     CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 End Try
@@ -1359,15 +1364,16 @@ Public Class Preferences_Calendar
             End If
             Return Value
         Catch ex As Exception
-            ' Any exception in the block above leads here: wait one second, then try one full
-            ' write. Every exception path returns Nothing, even when this retry succeeds, so
-            ' callers get Value back only on the normal path.
+            ' Any exception in the block above leads here: wait one second, then, if the config
+            ' table is loaded, try one full write. Every exception path returns Nothing, even
+            ' when this retry succeeds, so callers get Value back only on the normal path.
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             Threading.Thread.Sleep(1000)
             Try
                 ' Plain WriteXml uses XmlWriteMode.IgnoreSchema. Once a value has been saved,
                 ' the file no longer holds the inline schema, and the next load infers every
                 ' column, id included, as text.
-                oDataSetConfig.WriteXml(AppConfigFilename)
+                If oDataSetConfig.Tables.Contains(ConfigTableName) Then oDataSetConfig.WriteXml(AppConfigFilename)
             Catch exx As Exception
                 LogError.Write(exx, "PreferencesDataSet:SetValue")
                 Return Nothing
