@@ -125,13 +125,13 @@ Public Class Math
             If fieldDisplayName IsNot Nothing And fieldAlias IsNot Nothing Then 'we are looking for both
                 ' LIKE '%name%' matches anywhere in the formula text, so a change to "Phone"
                 ' also selects a formula that only uses "Mobile Phone".
-                afilteredDataRow = oDSMathFunctions.Tables(0).Select("(Formula LIKE '%" + fieldDescriptor.alias + "%')  OR (Formula LIKE '%" + fieldDescriptor.DisplayName + "%')", "OrderID")
+                afilteredDataRow = oDSMathFunctions.Tables(0).Select("(Formula LIKE '%" + EscapeLikeValue(fieldDescriptor.alias) + "%')  OR (Formula LIKE '%" + EscapeLikeValue(fieldDescriptor.DisplayName) + "%')", "OrderID")
 
             ElseIf fieldAlias IsNot Nothing Then 'we are looking only for alias
-                afilteredDataRow = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & fieldAlias & "%'", "OrderID")
+                afilteredDataRow = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & EscapeLikeValue(fieldAlias) & "%'", "OrderID")
 
             ElseIf fieldDisplayName IsNot Nothing Then 'we are looking only for DisplayName
-                afilteredDataRow = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & fieldDisplayName & "%'", "OrderID")
+                afilteredDataRow = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & EscapeLikeValue(fieldDisplayName) & "%'", "OrderID")
 
             Else 'if both are empty, just give me everything
                 afilteredDataRow = oDSMathFunctions.Tables(0).Select("", "OrderID")
@@ -148,7 +148,7 @@ Public Class Math
                 If currentFunctionRow.Item("ActiveFieldChanged") = True Then
                     ' Second, upper-cased containment test over the rows Select returned; a
                     ' row runs when either name occurs in its Formula.
-                    If (currentFunctionRow.Item("Formula").ToString.ToUpper.Contains(fieldAlias.ToUpper) = True) Or currentFunctionRow.Item("Formula").ToString.ToUpper.Contains(fieldDisplayName.ToUpper) = True Then
+                    If (fieldAlias IsNot Nothing AndAlso currentFunctionRow.Item("Formula").ToString.ToUpper.Contains(fieldAlias.ToUpper) = True) Or (fieldDisplayName IsNot Nothing AndAlso currentFunctionRow.Item("Formula").ToString.ToUpper.Contains(fieldDisplayName.ToUpper) = True) Then
 
                         'call the function that actually performs the calculation.
                         CalculateMathRow(HostApplication, HostFramework, currentFunctionRow, EntityRecord, EntityManager, ProductManager, CurrentContact, CurrentCompany, CurrentGroup, CurrentOpportunity, CurrentOpportunityProduct, HostTableName, cForm)
@@ -618,8 +618,9 @@ Public Class Math
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
 
                         Dim OverRideProductField As CustomEntityFieldDescriptor = Nothing
-                        If EntityManager IsNot Nothing Then
-                            OverRideProductField = CustomSubEntity.GetFieldDescriptorByANYString(ReadOverRide, EntityManager)
+                        If ProductManager IsNot Nothing Then
+                            OverRideProductField = Products.GetFieldDescriptorByAlias(ReadOverRide, ProductManager)
+                            If OverRideProductField Is Nothing Then OverRideProductField = Products.GetFieldDescriptorByDisplayName(ReadOverRide, ProductManager)
                             If OverRideProductField IsNot Nothing Then
                                 boolredOverRide = OverRideProductField.GetValue(CurrentOpportunityProduct)
                             End If
@@ -1455,7 +1456,7 @@ Public Class Math
                         ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
 
                             Dim sortC As SortCriteria() = New SortCriteria(0) {}
-                            sortC(0) = New SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_COMPANY.NAME", True), ListSortDirection.Ascending)
+                            sortC(0) = New SortCriteria(HostFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.NAME", True), ListSortDirection.Ascending)
 
                             Dim rTHis As CustomSubEntityGallanex = CType(EntityRecord, CustomSubEntityGallanex)
 
@@ -1834,9 +1835,9 @@ Public Class Math
 
                             Case "DurationValue".ToUpper
                                 ' DurationValue is divided by 36000000000.0, so 54000000000
-                                ' becomes 1.5. The quotient is formatted with the current
-                                ' culture, which may use a comma as the decimal separator.
-                                MathFunction = MathFunction.Replace("[" & ReplacableText & "]", (CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.DurationValue / 36000000000.0).ToString)
+                                ' becomes 1.5. The quotient is formatted with the invariant
+                                ' culture, so the decimal separator is always ".".
+                                MathFunction = MathFunction.Replace("[" & ReplacableText & "]", (CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.DurationValue / 36000000000.0).ToString(System.Globalization.CultureInfo.InvariantCulture))
 
                             Case "Type".ToUpper
                                 ' The value is escaped but not quoted. The token must sit
@@ -2102,6 +2103,25 @@ Public Class Math
     ''' </summary>
     Private Shared Function QuoteLiteral(ByVal value As String) As String
         Return """" & EscapeLiteral(value) & """"
+    End Function
+
+    ''' <summary>
+    ''' Makes a value safe inside a quoted DataTable LIKE pattern.
+    ''' </summary>
+    Friend Shared Function EscapeLikeValue(ByVal value As String) As String
+        If value Is Nothing Then Return String.Empty
+        Dim sb As New System.Text.StringBuilder(value.Length)
+        For Each c As Char In value
+            Select Case c
+                Case "'"c
+                    sb.Append("''")
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(c).Append("]")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
     End Function
 
     Private Shared Function EscapeLiteral(ByVal value As String) As String
