@@ -579,7 +579,7 @@ Namespace CustomControls
                                     Text = value.ToString
                                     Exit Try
                             End Select
-                            Me.Text = Convert.ToInt32(value).ToString("n" & DecimalDigits.ToString)
+                            Me.Text = Convert.ToDecimal(value).ToString("n" & DecimalDigits.ToString)
                         End If
 
                     Catch ex As Exception
