@@ -41,7 +41,7 @@ Partial Public Class frmEditProducts
 
             For Each dr As DataRow In oDSMathFunctions.Tables(0).Rows
 
-                If dr("Active") = True Then
+                If dr("Active") IsNot DBNull.Value AndAlso dr("Active") = True Then
 
                     '============
                     ' Check if this is the result of an Equation or Math Filter
@@ -50,8 +50,8 @@ Partial Public Class frmEditProducts
 
                     Dim oFieldDescriptor As CustomEntityFieldDescriptor = Products.GetFieldDescriptorByDisplayName(sFieldName, Me.EntityManagerOpportunityProduct)
 
-                    ' If neither the display name nor the alias finds a descriptor, the alias
-                    ' checks below throw, and the catch makes the method return -1.
+                    ' If neither the display name nor the alias finds a descriptor, only the
+                    ' checks by field name below apply.
                     If oFieldDescriptor Is Nothing Then
                         oFieldDescriptor = Products.GetFieldDescriptorByAlias(sFieldName, Me.EntityManagerOpportunityProduct)
                     End If
@@ -68,7 +68,7 @@ Partial Public Class frmEditProducts
 
                         iCalcType = 1
 
-                    ElseIf dr("Formula").ToUpper.indexof("." & (oFieldDescriptor.Alias.ToUpper.Trim)) <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso dr("Formula").ToUpper.indexof("." & (oFieldDescriptor.Alias.ToUpper.Trim)) <> -1 Then
 
                         iCalcType = 1
 
@@ -76,7 +76,7 @@ Partial Public Class frmEditProducts
 
                         iCalcType = 1
 
-                    ElseIf oFieldDescriptor.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDescriptor.Alias = "UNIT_COST" Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso (oFieldDescriptor.Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or oFieldDescriptor.Alias = "UNIT_COST") Then
 
                         If dr("Formula").ToUpper.indexof("." & oFieldDescriptor.DisplayName.ToUpper.Trim) <> -1 Then
 
@@ -92,11 +92,11 @@ Partial Public Class frmEditProducts
 
                         iCalcType = 0
 
-                    ElseIf dr("resultfield").toupper.indexof("[" & (oFieldDescriptor.DisplayName.ToUpper.Trim) & "]") <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso dr("resultfield").toupper.indexof("[" & (oFieldDescriptor.DisplayName.ToUpper.Trim) & "]") <> -1 Then
 
                         iCalcType = 0
 
-                    ElseIf dr("resultfield").toupper.indexof("[" & (oFieldDescriptor.Alias.ToUpper.Trim) & "]") <> -1 Then
+                    ElseIf oFieldDescriptor IsNot Nothing AndAlso dr("resultfield").toupper.indexof("[" & (oFieldDescriptor.Alias.ToUpper.Trim) & "]") <> -1 Then
 
                         iCalcType = 0
 
@@ -132,7 +132,7 @@ Partial Public Class frmEditProducts
 
 
         Catch oError As Exception
-
+            LogError.Write(oError, "FieldCalculationType")
         End Try
 
         Return -1
