@@ -420,7 +420,7 @@ Public Class frmBaseNote
     Private Sub lblClose_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblClose.MouseHover
         Dim objSuperTipSettings As New SuperTipSettings
         objSuperTipSettings.Text = "Close this note (ALT+Left)"
-        janusSuperTip1.Show(objSuperTipSettings, Me.lblSlide)
+        janusSuperTip1.Show(objSuperTipSettings, Me.lblClose)
     End Sub
 
     Private Sub lblResizer_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblResizeMe.MouseDown

@@ -360,7 +360,7 @@ Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
     Private Sub lblClose_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblClose.MouseHover
         Dim t As New Janus.Windows.Common.SuperTipSettings
         t.Text = "Close this note (ALT+Left)"
-        janusSuperTip1.Show(t, Me.lblSlide)
+        janusSuperTip1.Show(t, Me.lblClose)
     End Sub
 #End Region
 

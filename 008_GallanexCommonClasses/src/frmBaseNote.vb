@@ -350,7 +350,7 @@ Public Class frmBaseNote
     Private Sub lblClose_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblClose.MouseHover
         Dim sp As New Janus.Windows.Common.SuperTipSettings
         sp.Text = "Close this note (ALT+Left)"
-        Me.janusSuperTip1.Show(sp, Me.lblSlide)
+        Me.janusSuperTip1.Show(sp, Me.lblClose)
 
     End Sub
 
