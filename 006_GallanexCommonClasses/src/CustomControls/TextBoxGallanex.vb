@@ -278,8 +278,8 @@ Public Class TextBoxGallanex
 
             Try
                 ' Descriptors are resolved and handlers added only while all four descriptors are
-                ' still Nothing. The first FieldName assignment wins: later ones change _FieldName
-                ' only, so handlers are never added twice. TableName must be set before FieldName
+                ' still Nothing. The first FieldName assignment that finds one wins; each handler is removed
+                ' before it is added, so a repeat never adds it twice. TableName must be set before FieldName
                 ' because it picks the branch.
                 If Me.ContactFieldDescriptor Is Nothing And Me.CompanyFieldDescriptor Is Nothing And Me.GroupFieldDescriptor Is Nothing And Me.OpportunityFieldDescriptor Is Nothing Then
 
@@ -289,15 +289,21 @@ Public Class TextBoxGallanex
                             ' The EventHandler delegate binds to the parameterless RefreshUI,
                             ' since a Visual Basic relaxed delegate can drop all arguments but not
                             ' some. RefreshUI(sender) is the sub-entity path.
+                            RemoveHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentContactChanged, RefreshDetailsEventHandler
                             AddHandler HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentContactChanged, RefreshDetailsEventHandler
                         Case ACTData.ACTTableName.TBL_COMPANY
                             Me.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(value, Me.HostFramework)
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentCompanyChanged, RefreshDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentCompanyChanged, RefreshDetailsEventHandler
 
                         Case ACTData.ACTTableName.TBL_GROUP
                             Me.GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(value, Me.HostFramework)
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
+                            RemoveHandler HostApplication.CurrentGroupChanged, RefreshDetailsEventHandler
                             AddHandler HostApplication.CurrentGroupChanged, RefreshListDetailsEventHandler
 
                             AddHandler HostApplication.CurrentGroupChanged, RefreshDetailsEventHandler
@@ -309,11 +315,16 @@ Public Class TextBoxGallanex
                             ' Opportunities get only the refresh handler.
                             ' Math_CurrentContactChanged is not hooked here, so field edits reach
                             ' this control only through other paths.
+                            RemoveHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
                             AddHandler HostApplication.CurrentOpportunityChanged, RefreshListDetailsEventHandler
 
                     End Select
                     ' The layout handlers are added for every table, including a TableName that
                     ' matched no case above.
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanged, New Act.UI.ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutChanged)
+                    RemoveHandler HostApplication.ApplicationState.LayoutChanging, New Act.UI.ActApplicationState.LayoutChangingHandler(AddressOf ACTAppState_LayoutChanging)
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoaded, New Act.UI.ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoaded)
+                    RemoveHandler HostApplication.ApplicationState.LayoutLoading, New Act.UI.ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoading)
                     AddHandler HostApplication.ApplicationState.LayoutChanged, New Act.UI.ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutChanged)
                     AddHandler HostApplication.ApplicationState.LayoutChanging, New Act.UI.ActApplicationState.LayoutChangingHandler(AddressOf ACTAppState_LayoutChanging)
                     AddHandler HostApplication.ApplicationState.LayoutLoaded, New Act.UI.ActApplicationState.LayoutChangeHandler(AddressOf ACTAppState_LayoutLoaded)
@@ -708,11 +719,11 @@ Public Class TextBoxGallanex
    Public Property ACTField() As String Implements Act.Shared.ComponentModel.IHostControlBoundComponent.ACTField
         Get
             ' Reading ACTField while it is empty and EntityName is CONTACT, COMPANY, GROUP or
-            ' OPPORTUNITY calls SelectActField, which can open a modal field-picker dialog. The
-            ' result is stored in _ACTField, so later reads do not run it again.
+            ' OPPORTUNITY calls SelectActField, which can open a modal field-picker dialog. On
+            ' success the chosen field name is stored in _ACTField, so later reads do not run it again.
             If _ACTField = String.Empty Then
                 If EntityName.ToUpper = "CONTACT" Or EntityName.ToUpper = "COMPANY" Or EntityName.ToUpper = "GROUP" Or EntityName.ToUpper = "OPPORTUNITY" Then
-                    _ACTField = SelectActField()
+                    If SelectActField() Then _ACTField = Me.FieldName
                 End If
             End If
             Return _ACTField
