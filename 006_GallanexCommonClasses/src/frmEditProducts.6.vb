@@ -162,6 +162,7 @@ Partial Public Class frmEditProducts
                     ' Tells the parent list that a record was removed and it must be reloaded.
                     NeedToRefreshList = True
                 Else
+                    NeedToRefreshList = True
                     Me.Close()
                 End If
             End If
@@ -240,29 +241,32 @@ Partial Public Class frmEditProducts
             PrintForm1.PrinterSettings.DefaultPageSettings.Landscape = Landscape
 
             ' The nav bar and designer toolbar are hidden so they do not appear in the
-            ' printout. Both are shown again after printing.
-            usrPanelNavBar.Visible = False
-
-            usrPanelNavBar.Visible = False
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-            End If
-
+            ' printout. Both are shown again after printing, also when printing fails.
             Dim PreviousBackColor As Color = Me.BackColor
-            Me.BackColor = Color.White
-            ' Lets the form repaint with the white background and hidden toolbars before its
-            ' client area is captured.
-            Application.DoEvents()
-            PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
+            Try
+                usrPanelNavBar.Visible = False
 
-            usrPanelNavBar.Visible = True
+                usrPanelNavBar.Visible = False
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
+                End If
 
-            ' Restores the colour saved before the background was forced to white for
-            ' printing.
-            Me.BackColor = PreviousBackColor
+                Me.BackColor = Color.White
+                ' Lets the form repaint with the white background and hidden toolbars before its
+                ' client area is captured.
+                Application.DoEvents()
+                PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
+
+                usrPanelNavBar.Visible = True
+
+                ' Restores the colour saved before the background was forced to white for
+                ' printing.
+                Me.BackColor = PreviousBackColor
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
@@ -324,8 +328,9 @@ Partial Public Class frmEditProducts
         Try
             Dim HistoryType = New HistoryType(SystemHistoryType.Unknown)
             Dim History As History
-            Dim pFrmRecordHistory As Gallanex.Common.Views.frmRecordHistoryExtended = New Gallanex.Common.Views.frmRecordHistoryExtended(HostApplication, HostFramework, PreferencesNetwork, HistoryType, EntityBindingSource.Current.GetContacts, EntityBindingSource.Current.GetOpportunities, History, "")
-            pFrmRecordHistory.ShowDialog(Me)
+            Using pFrmRecordHistory As Gallanex.Common.Views.frmRecordHistoryExtended = New Gallanex.Common.Views.frmRecordHistoryExtended(HostApplication, HostFramework, PreferencesNetwork, HistoryType, EntityBindingSource.Current.GetContacts, EntityBindingSource.Current.GetOpportunities, History, "")
+                pFrmRecordHistory.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "usrBtnHistory_Click")
         End Try
@@ -340,7 +345,7 @@ Partial Public Class frmEditProducts
     End Sub
 
     Private Sub usrLayoutDropdown_LayoutDropDownChanged(LayoutFileName As String) Handles usrLayoutDropdown.LayoutDropDownChanged
-        LayoutChanged(Preferences_Entity.PreferenceFolderShared & LayoutFileName)
+        LayoutChanged(HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & EntityName & "\" & LayoutFileName)
     End Sub
 
     Private Sub LayoutChanged(LayoutFileNameAndPath As String)
