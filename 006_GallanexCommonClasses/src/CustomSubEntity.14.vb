@@ -89,7 +89,7 @@ Partial Public Class CustomSubEntity
                             ' Empty values never add a separator. Values "", "A", "", "B" give
                             ' "A ; B".
                             If sCompanyDisplayValue <> String.Empty Then
-                                sCompanies = sCompanies & " ; " & sCompanyDisplayValue
+                                sCompanies = sCompanies & IIf(lMultiLine, vbCr, " ; ") & sCompanyDisplayValue
                             End If
                         End If
                     Next
@@ -172,7 +172,7 @@ Partial Public Class CustomSubEntity
                             sOpportunities = sOpportunityDisplayValue
                         Else
                             If sOpportunityDisplayValue <> String.Empty Then
-                                sOpportunities = sOpportunities & " ; " & sOpportunityDisplayValue
+                                sOpportunities = sOpportunities & IIf(lMultiLine, vbCr, " ; ") & sOpportunityDisplayValue
                             End If
                         End If
                     Next
@@ -618,7 +618,7 @@ Partial Public Class CustomSubEntity
                     End If
                     If bCopyFile Then
                         If FullDestinationPathAndFileName.ToUpper.EndsWith(cNewCustomEntityDescriptor.Name.ToUpper & ".JPG") Then
-                            System.IO.File.Copy(FullSourcePathAndFileName, PreferenceFolderShared & "projects.JPG", True)
+                            System.IO.File.Copy(FullSourcePathAndFileName, PreferenceFolderShared & cNewCustomEntityDescriptor.Name & ".JPG", True)
                         Else
                             If System.IO.File.Exists(FullDestinationPathAndFileName) Then
                                 If Overwrite = True Then
