@@ -30,8 +30,9 @@ Partial Public Class CustomSubEntity
          End If
 
          Dim cDescriptorManager As New Act.Framework.Database.FieldDescriptorManager(HostFramework)
-         Dim dlg As New frmSubEntityFieldsSecurityGallanex(HostFramework, cDescriptorManager, cFieldDescriptor)
-         Return dlg.ShowDialog
+         Using dlg As New frmSubEntityFieldsSecurityGallanex(HostFramework, cDescriptorManager, cFieldDescriptor)
+            Return dlg.ShowDialog
+         End Using
 
       Catch ex As Exception
 
