@@ -63,6 +63,7 @@ Partial Public Class CustomSubEntity
             frmP.Text = "Download Templates"
             frmP.lblTitle.text = "Downloading templates..."
             Dim maxCount As Integer = 100
+            Dim totalCount As Integer = 0
             frmP.ProgressBar1.Maximum = maxCount
             frmP.ProgressBar1.Value = 1
             frmP.Visible = True
@@ -83,6 +84,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Charts\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -94,6 +96,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Free Addons\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -105,6 +108,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Pivots\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -116,6 +120,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Projects\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -127,6 +132,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\ReportX\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -138,6 +144,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Tables\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -149,6 +156,7 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Third Party\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
@@ -160,11 +168,12 @@ Partial Public Class CustomSubEntity
                 frmP.topmost = True
                 Application.DoEvents()
                 FTP.Download(ff.Path & "/" & ff.Filename, sDestinationFolder & "\Views\" & ff.Filename, True)
+                totalCount += 1
                 System.Threading.Thread.Sleep(2000)
             Next
 
             frmP.Hide()
-            Return filesList.Count
+            Return totalCount
 
         Catch wex As System.Net.WebException
             MessageBox.Show("Could not connect to the internet at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
