@@ -48,7 +48,7 @@ Namespace CustomControls
         ''' </summary>
         Friend Function LoadPreferences() As Boolean
             Try
-                Dim frm As New wzdSelectCustomField(Me.HostFramework, Me.Preferences, ACTData.ACTTableName.TBL_CUSTOM, FieldDataType.Integer, Me.EntityName, Me.ACTField)
+                Using frm As New wzdSelectCustomField(Me.HostFramework, Me.Preferences, ACTData.ACTTableName.TBL_CUSTOM, FieldDataType.Integer, Me.EntityName, Me.ACTField)
 
                 If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     ColumnName = frm.GetColumnName
@@ -56,6 +56,7 @@ Namespace CustomControls
                     Me.BackColor = Color.LightGray
                     Return False
                 End If
+                End Using
                 RunDesignerWizard = False
                 Return True
             Catch ex As Exception
