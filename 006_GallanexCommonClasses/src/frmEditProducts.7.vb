@@ -110,11 +110,11 @@ Partial Public Class frmEditProducts
                     ' LIKE '%name%' matches any formula containing the name as a substring.
                     ' Changing "Price" also recalculates formulas that mention only "Unit
                     ' Price". Rows come back sorted by OrderID, so formulas run in that order.
-                    oRows = oDSMathFunctions.Tables(0).Select(CStr("(Formula LIKE '%" + fieldDescriptor.alias + "%')  OR (Formula LIKE '%" + fieldDescriptor.DisplayName + "%')"), "OrderID")
+                    oRows = oDSMathFunctions.Tables(0).Select(CStr("(Formula LIKE '%" + Math.EscapeLikeValue(strAlias) + "%')  OR (Formula LIKE '%" + Math.EscapeLikeValue(strDisplayName) + "%')"), "OrderID")
                 ElseIf strAlias IsNot Nothing Then
-                    oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strAlias + "%'", "OrderID")
+                    oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + Math.EscapeLikeValue(strAlias) + "%'", "OrderID")
                 ElseIf strDisplayName IsNot Nothing Then
-                    oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strDisplayName + "%'", "OrderID")
+                    oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + Math.EscapeLikeValue(strDisplayName) + "%'", "OrderID")
                 Else
                     ' With neither name readable, every formula is recalculated, as for a
                     ' Nothing descriptor.
@@ -288,10 +288,11 @@ Partial Public Class frmEditProducts
                             ElseIf objResults.GetType.ToString = "System.Integer" Then
                                 intValue = DirectCast(objResults, Integer)
                             Else
-                                ' Other types are cut at the first "." instead of rounded, so
-                                ' 7.9 gives 7 and -7.9 gives -7.
-                                If Not objResults.ToString.IndexOf(".") = -1 Then
-                                    intValue = CInt(objResults.ToString.Substring(0, objResults.ToString.IndexOf(".")))
+                                ' Other types are cut at the first decimal separator instead of
+                                ' rounded, so 7.9 gives 7 and -7.9 gives -7.
+                                Dim strSep As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+                                If Not objResults.ToString.IndexOf(strSep) = -1 Then
+                                    intValue = CInt(objResults.ToString.Substring(0, objResults.ToString.IndexOf(strSep)))
                                 Else
                                     intValue = Convert.ToInt32(objResults.ToString)
                                 End If
@@ -346,6 +347,7 @@ Partial Public Class frmEditProducts
         ' descriptor.
         Return oField
     End Function
+
 #End Region
 
 #Region "   Form Methods - Public"
