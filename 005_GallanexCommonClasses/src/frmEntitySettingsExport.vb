@@ -79,7 +79,7 @@ Public Class frmEntitySettingsExport
             If Me.chkPassWordProtectFile.CheckState = CheckState.Checked Then
                 ' Both entries are compared as typed, so entries that differ only by leading or
                 ' trailing spaces fail this check.
-                If Me.txtPassword1.Text <> Me.txtPassword2.Text Then
+                If Me.txtPassword1.Text = "" OrElse Me.txtPassword1.Text <> Me.txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.txtPassword1.Focus()
                     Exit Sub

@@ -77,8 +77,8 @@ Public Class frmEntitySettingsExport
             'Password validation
             If Me.chkPassWordProtectFile.CheckState = CheckState.Checked Then 'Trying to password protect the file
                 ' The match is on the text as typed, so entries that differ only in leading or
-                ' trailing spaces fail; two empty boxes pass.
-                If Me.txtPassword1.Text <> Me.txtPassword2.Text Then
+                ' trailing spaces fail; an empty password fails too.
+                If Me.txtPassword1.Text = "" OrElse Me.txtPassword1.Text <> Me.txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.txtPassword1.Focus()
                     Return

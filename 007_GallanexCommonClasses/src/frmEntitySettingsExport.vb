@@ -92,7 +92,7 @@ Public Class frmEntitySettingsExport
             End If
 
             If chkPassWordProtectFile.CheckState = CheckState.Checked Then
-                If txtPassword1.Text <> txtPassword2.Text Then
+                If txtPassword1.Text = "" OrElse txtPassword1.Text <> txtPassword2.Text Then
                     MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     txtPassword1.Focus()
                     Exit Sub

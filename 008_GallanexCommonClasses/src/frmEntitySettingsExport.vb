@@ -62,7 +62,7 @@ Public Class frmEntitySettingsExport
 
 			' Both entries are compared as typed, so entries that differ only in leading or
 			' trailing spaces do not match.
-			If Me.chkPassWordProtectFile.CheckState = CheckState.Checked AndAlso Me.txtPassword1.Text <> Me.txtPassword2.Text Then
+			If Me.chkPassWordProtectFile.CheckState = CheckState.Checked AndAlso (Me.txtPassword1.Text = "" OrElse Me.txtPassword1.Text <> Me.txtPassword2.Text) Then
 				MessageBox.Show("Passwords do not match!", "Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Me.txtPassword1.Focus()
 				Exit Sub
