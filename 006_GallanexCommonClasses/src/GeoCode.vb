@@ -584,6 +584,7 @@ Public Class GeoCode
         End Sub
 
         Public Sub New(status As String, lat As Decimal, lon As Decimal, addr As String, UTC As Decimal)
+            Me.status = status
             Latitude = lat
             Longitude = lon
             FormattedAddress = addr
