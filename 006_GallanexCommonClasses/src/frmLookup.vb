@@ -130,6 +130,7 @@ Public Class frmLookup
             ' has none.
             picklist = Me.HostFramework.PickLists.GetPickList(Me.DBFieldDescriptor)
 
+            Me.cboLookupText.Items.Clear()
             If picklist IsNot Nothing Then
                 For Each item As Act.Framework.PickLists.PickListItem In picklist.Items
                     Me.cboLookupText.Items.Add(item.Value)
@@ -217,9 +218,9 @@ Public Class frmLookup
                     Case "Act.UI.IResourceView", "Act.UI.IContactListView", "Act.UI.IContactDetailView"
                         Me.cboLookupTables.SelectedIndex = 0
                     Case "Act.UI.ICompanyListView", "Act.UI.ICompanyDetailView"
-                        Me.cboLookupTables.SelectedIndex = 1
-                    Case "Act.UI.IGroupListView", "Act.UI.IGroupDetailView"
                         Me.cboLookupTables.SelectedIndex = 2
+                    Case "Act.UI.IGroupListView", "Act.UI.IGroupDetailView"
+                        Me.cboLookupTables.SelectedIndex = 1
                     Case "Act.UI.IOpportunityView", "Act.UI.IOpportunityDetailView"
                         Me.cboLookupTables.SelectedIndex = 3
                     Case "Act.UI.ICalendarView", "Act.UI.ITaskView"
@@ -248,9 +249,9 @@ Public Class frmLookup
 
     Private Sub UpdateFields()
         Try
-            ' The handler is detached so that filling and preselecting a field neither saves the
-            ' index nor rebuilds the operators. The Finally block reattaches it even after an
-            ' exception.
+            ' The handler is detached so that filling and preselecting a field does not save the
+            ' index. The descriptor and operators are updated once at the end. The Finally block
+            ' reattaches it even after an exception.
             RemoveHandler cboTableFields.SelectedIndexChanged, AddressOf cboTableFields_SelectedIndexChanged
             cboTableFields.Items.Clear()
             ' Sorted order is what the stored index refers to. For example, a saved "3" selects
@@ -365,6 +366,11 @@ Public Class frmLookup
                     Dim SelNumber = Me.Preferences.GetValue(Me.cboLookupTables.SelectedItem.ToString & ".NavBar.LookupField")
                     If Not Convert.ToInt32(SelNumber) > Me.cboTableFields.Items.Count Then Me.cboTableFields.SelectedIndex = Convert.ToInt32(SelNumber)
                 End If
+            End If
+
+            If Me.cboTableFields.SelectedItem IsNot Nothing Then
+                Me.DBFieldDescriptor = CType(Me.cboTableFields.SelectedItem, Act.Framework.ComponentModel.DBFieldDescriptor)
+                Me.UpdateCriteria()
             End If
 
 
