@@ -443,11 +443,13 @@ Public Class Preferences_Impact
             End If
 
             ' Moves an older CustomViews folder into CurrentDatabase only when it still holds
-            ' CustomViews.xml. MathFunctions is merged in and removed only after a successful
-            ' copy.
+            ' CustomViews.xml. CurrentDatabase already exists, so both CustomViews and MathFunctions
+            ' are merged in and removed only after a successful copy.
             If System.IO.Directory.Exists(PreferenceFolder & "CustomViews\") Then
                 If System.IO.File.Exists(PreferenceFolder & "CustomViews\CustomViews.xml") Then
-                    System.IO.Directory.Move(PreferenceFolder & "CustomViews\", PreferenceFolder & "CurrentDatabase\")
+                    If Gallanex.Common.Utilities.Computer.CopyDirectory(PreferenceFolder & "CustomViews\", PreferenceFolder & "CurrentDatabase\", False) Then
+                        System.IO.Directory.Delete(PreferenceFolder & "CustomViews\", True)
+                    End If
                     If Gallanex.Common.Utilities.Computer.CopyDirectory(PreferenceFolder & "MathFunctions\", PreferenceFolder & "CurrentDatabase\", False) Then
                         System.IO.Directory.Delete(PreferenceFolder & "MathFunctions\", True)
                     End If
@@ -950,11 +952,11 @@ Public Class Preferences_Impact
             End If
             Return Value
         Catch ex As Exception
-            ' On any failure, including a lookup against a config table that never loaded, this
-            ' waits one second and tries the write once more. A second failure is logged.
+            ' On any failure this waits one second and, if the config table is loaded, tries the
+            ' write once more. A second failure is logged.
             Threading.Thread.Sleep(1000)
             Try
-                oDataSetConfig.WriteXml(ConfigFilename)
+                If oDataSetConfig.Tables.Contains(ConfigTableName) Then oDataSetConfig.WriteXml(ConfigFilename)
             Catch ex2 As Exception
                 Utilities.LogError.Write(ex2, "PreferencesDataSet:SetValue")
                 Return Nothing
@@ -981,7 +983,7 @@ Public Class Preferences_Impact
         Catch ex As Exception
             Threading.Thread.Sleep(1000)
             Try
-                oDataSetConfig.WriteXml(ConfigFilename)
+                oDataSetConfig.WriteXml(fileNameAndPath, XmlWriteMode.WriteSchema)
             Catch ex2 As Exception
                 Utilities.LogError.Write(ex2, "PreferencesDataSet:SaveWebPreferences")
                 Return False
@@ -1102,12 +1104,16 @@ Public Class Preferences_Impact
 
     End Function
     ''' <summary>
-    ''' Writes to PreferenceFolderShared &amp; "&lt;entity&gt;\MathFunctions.xml" and creates the
+    ''' Writes to PreferenceFolderShared &amp; "&lt;entity&gt;\MathFunctions.xml", or to
+    ''' MathFunctionsV10.xml for "PRODUCT_SERVICE" as GetMathFunctionsDataSet reads, and creates the
     ''' folder if needed. It waits up to about 1.1 s while the file is in use, then writes anyway.
     ''' Failures are logged, not thrown.
     ''' </summary>
     Public Sub SaveMathFunctionsDataSet(ByVal dataset As DataSet, ByVal Entityname As String)
         Dim FileNameandPath As String = Me.PreferenceFolderShared & Entityname & "\MathFunctions.xml"
+        If Entityname = "PRODUCT_SERVICE" Then
+            FileNameandPath = Me.PreferenceFolderShared & Entityname & "\MathFunctionsV10.xml"
+        End If
         Try
             Dim iCounter As Integer = 0
             While Gallanex.Common.Utilities.Computer.FileInUse(FileNameandPath)
@@ -1177,7 +1183,8 @@ Public Class Preferences_Impact
     ''' <summary>
     ''' Same upgrade-on-read scheme as the formulas: missing columns are appended and backfilled,
     ''' mostly with String.Empty, and nothing is saved here. Any exception is logged and answered
-    ''' with a new empty data set, which overwrites the file.
+    ''' with a new empty data set, which overwrites the file unless the error was an I/O error
+    ''' reading it, which leaves the file as it is.
     ''' </summary>
     Public Function GetAutomationDataSet(ByVal fi As System.IO.FileInfo) As DataSet
         Try
@@ -1434,6 +1441,9 @@ Public Class Preferences_Impact
 
 
             Return oDataSet
+        Catch ex As System.IO.IOException
+            Utilities.LogError.Write(ex, "GetAutomationDataSet")
+            Return CreateAutomationDataset(Nothing)
         Catch ex As Exception
             Utilities.LogError.Write(ex, "GetAutomationDataSet")
             Return CreateAutomationDataset(fi.FullName)
@@ -2255,7 +2265,7 @@ Public Class Preferences_Impact
                 Case GallanexEnumorators.PluginMode.Contact
                     CType(AvailViews.Rows.Find("Act.UI.IContactListView"), ModuleOptions.AvailViewsRow).ListView = True
                 Case GallanexEnumorators.PluginMode.Dashboard
-                    CType(AvailViews.Rows.Find("Act.UI.IDashboardView"), ModuleOptions.AvailViewsRow).ListView = True
+                    If AvailViews.Rows.Find("Act.UI.IDashboardView") IsNot Nothing Then CType(AvailViews.Rows.Find("Act.UI.IDashboardView"), ModuleOptions.AvailViewsRow).ListView = True
                 Case GallanexEnumorators.PluginMode.Group
                     CType(AvailViews.Rows.Find("Act.UI.IGroupListView"), ModuleOptions.AvailViewsRow).ListView = True
                 Case GallanexEnumorators.PluginMode.Histories
