@@ -425,7 +425,9 @@ Public Class Preferences_Impact
 
             'If the original database directory from old version of MFS preference folder exists, then creat the current database directory from the CustomViews directory
             If Directory.Exists(PreferenceFolder & "CustomViews\") AndAlso File.Exists(PreferenceFolder & "CustomViews\CustomViews.xml") Then
-                Directory.Move(PreferenceFolder & "CustomViews\", PreferenceFolder & "CurrentDatabase\")
+                If Computer.CopyDirectory(PreferenceFolder & "CustomViews\", PreferenceFolder & "CurrentDatabase\", False) = True Then
+                    Directory.Delete(PreferenceFolder & "CustomViews\", True)
+                End If
                 'Move the MathFunctions from the PreferenceFolder to the CurrentDatabase
                 If Computer.CopyDirectory(PreferenceFolder & "MathFunctions\", PreferenceFolder & "CurrentDatabase\", False) = True Then
                     Directory.Delete(PreferenceFolder & "MathFunctions\", True)
