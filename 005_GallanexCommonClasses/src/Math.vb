@@ -83,12 +83,12 @@ Public Class Math
             Dim oRows() As DataRow = Nothing
             If Not dStrDisplayName Is Nothing And Not dStrAlias Is Nothing Then
 
-                oRows = oDSMathFunctions.Tables(0).Select("(" + "Formula" + " LIKE " + "'%" + fieldDescriptor.alias.Replace("'", "''") + "%') " + " OR" + " (Formula LIKE " + "'%" + fieldDescriptor.DisplayName.Replace("'", "''") + "%')", "OrderID")
+                oRows = oDSMathFunctions.Tables(0).Select("(" + "Formula" + " LIKE " + "'%" + System.Text.RegularExpressions.Regex.Replace(fieldDescriptor.alias, "[\[\]*%]", "[$0]").Replace("'", "''") + "%') " + " OR" + " (Formula LIKE " + "'%" + System.Text.RegularExpressions.Regex.Replace(fieldDescriptor.DisplayName, "[\[\]*%]", "[$0]").Replace("'", "''") + "%')", "OrderID")
 
             ElseIf Not dStrAlias Is Nothing Then
-                oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE " + "'%" + dStrAlias.Replace("'", "''") + "%'", "OrderID")
+                oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE " + "'%" + System.Text.RegularExpressions.Regex.Replace(dStrAlias, "[\[\]*%]", "[$0]").Replace("'", "''") + "%'", "OrderID")
             ElseIf Not dStrDisplayName Is Nothing Then
-                oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE " + "'%" + dStrDisplayName.Replace("'", "''") + "%'", "OrderID")
+                oRows = oDSMathFunctions.Tables(0).Select("Formula LIKE " + "'%" + System.Text.RegularExpressions.Regex.Replace(dStrDisplayName, "[\[\]*%]", "[$0]").Replace("'", "''") + "%'", "OrderID")
             Else
 
                 oRows = oDSMathFunctions.Tables(0).Select("", "OrderID")
@@ -524,8 +524,9 @@ Public Class Math
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
                         Dim oOverRideField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Nothing
-                        If EntityManager IsNot Nothing Then
-                            oOverRideField = CustomSubEntity.GetFieldDescriptorByANYString(strOverRideFieldAlias, EntityManager)
+                        If ProductManager IsNot Nothing Then
+                            oOverRideField = Products.GetFieldDescriptorByAlias(strOverRideFieldAlias, ProductManager)
+                            If oOverRideField Is Nothing Then oOverRideField = Products.GetFieldDescriptorByDisplayName(strOverRideFieldAlias, ProductManager)
                             If Not oOverRideField Is Nothing Then
                                 lblnDoNotPerform = oOverRideField.GetValue(CurrentOpportunityProduct)
                             End If
@@ -1263,7 +1264,7 @@ Public Class Math
 
                             Case ACTData.ACTTableName.TBL_CUSTOM
                                 Dim lSortCriteria(0) As Act.Shared.Collections.SortCriteria
-                                lSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_COMPANY.NAME", True), System.ComponentModel.ListSortDirection.Ascending)
+                                lSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.NAME", True), System.ComponentModel.ListSortDirection.Ascending)
                                 Dim oSubEntity As CustomSubEntityGallanex = EntityRecord
                                 Dim lCompanies As Act.Framework.Companies.CompanyList = oSubEntity.GetCompanies(lSortCriteria)
                                 If Not lCompanies Is Nothing Then
@@ -1600,7 +1601,7 @@ Public Class Math
                             Case "Duration".ToUpper
                                 lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Duration)
                             Case "DurationValue".ToUpper
-                                lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", (CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.DurationValue / 36000000000).ToString)
+                                lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", (CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.DurationValue / 36000000000).ToString(System.Globalization.CultureInfo.InvariantCulture))
                             Case "Type".ToUpper
                                 lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Type.Name.ToString)
                             Case "Details".ToUpper

@@ -137,15 +137,15 @@ Public Class Math
                 ' rows are simply recalculated.
                 cRows = oDSMathFunctions.Tables(0).Select(
                     "(Formula LIKE '%" _
-                    & sAlieas.Replace("'", "''") _
+                    & System.Text.RegularExpressions.Regex.Replace(sAlieas, "[\[\]*%]", "[$0]").Replace("'", "''") _
                     & "%')  OR (Formula LIKE '%" _
-                    & sDisplayName.Replace("'", "''") _
+                    & System.Text.RegularExpressions.Regex.Replace(sDisplayName, "[\[\]*%]", "[$0]").Replace("'", "''") _
                     & "%')",
                     "OrderID")
             ElseIf sAlieas IsNot Nothing Then
-                cRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & sAlieas.Replace("'", "''") & "%'", "OrderID")
+                cRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & System.Text.RegularExpressions.Regex.Replace(sAlieas, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'", "OrderID")
             ElseIf sDisplayName IsNot Nothing Then
-                cRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & sDisplayName.Replace("'", "''") & "%'", "OrderID")
+                cRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" & System.Text.RegularExpressions.Regex.Replace(sDisplayName, "[\[\]*%]", "[$0]").Replace("'", "''") & "%'", "OrderID")
             Else
                 cRows = oDSMathFunctions.Tables(0).Select("", "OrderID")
             End If
@@ -576,8 +576,9 @@ Public Class Math
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_PRODUCTS Then
                         Dim cFieldDescriptor As CustomEntityFieldDescriptor = Nothing
-                        If EntityManager IsNot Nothing Then
-                            cFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(sOverrideFieldName, EntityManager)
+                        If ProductManager IsNot Nothing Then
+                            cFieldDescriptor = Products.GetFieldDescriptorByAlias(sOverrideFieldName, ProductManager)
+                            If cFieldDescriptor Is Nothing Then cFieldDescriptor = Products.GetFieldDescriptorByDisplayName(sOverrideFieldName, ProductManager)
                             If cFieldDescriptor IsNot Nothing Then bOverride = cFieldDescriptor.GetValue(CurrentOpportunityProduct)
                         End If
                     ElseIf HostTableName = ACTData.ACTTableName.TBL_CUSTOM Then
@@ -740,7 +741,7 @@ Public Class Math
                                         If cList.Count > 0 Then CurrentCompany = cList(0)
                                     Case ACTData.ACTTableName.TBL_CUSTOM
                                         Dim cSortCriteria(0) As Act.Shared.Collections.SortCriteria
-                                        cSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Groups.GetGroupFieldDescriptor("TBL_COMPANY.NAME", True), System.ComponentModel.ListSortDirection.Ascending)
+                                        cSortCriteria(0) = New Act.Shared.Collections.SortCriteria(HostFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.NAME", True), System.ComponentModel.ListSortDirection.Ascending)
                                         Dim cCustomEntity As CustomSubEntityGallanex = EntityRecord
                                         Dim cList As Act.Framework.Companies.CompanyList = cCustomEntity.GetCompanies(cSortCriteria)
                                         If cList.Count > 0 Then CurrentCompany = cList(0)
