@@ -48,11 +48,10 @@ Partial Public Class frmEditProducts
             Dim oRow As DataRow
             bResult = -1
             For Each oRow In oDSMathFunctions.Tables(0).Rows
-                If oRow.Item("Active") = True Then
+                If oRow.Item("Active") IsNot DBNull.Value AndAlso oRow.Item("Active") = True Then
 
-                    ' If neither the display name nor the alias finds a descriptor, any check that
-                    ' reaches it throws. The Catch then returns -1 and discards matches from
-                    ' earlier rows.
+                    ' If neither the display name nor the alias finds a descriptor, only the
+                    ' checks by field name apply.
                     Dim oEntityFieldDescriptor As CustomEntityFieldDescriptor = Products.GetFieldDescriptorByDisplayName(sFieldName, EntityManagerOpportunityProduct)
                     If oEntityFieldDescriptor Is Nothing Then oEntityFieldDescriptor = Products.GetFieldDescriptorByAlias(sFieldName, EntityManagerOpportunityProduct)
 
@@ -62,11 +61,11 @@ Partial Public Class frmEditProducts
                         bResult = 1
                     ElseIf oRow.Item("Formula").ToUpper.indexof("[" & sFieldName.ToUpper.Trim & "]") <> -1 Then
                         bResult = 1
-                    ElseIf oRow.Item("Formula").ToUpper.indexof("." & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias.ToUpper.Trim) <> -1 Then
+                    ElseIf oEntityFieldDescriptor IsNot Nothing AndAlso oRow.Item("Formula").ToUpper.indexof("." & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias.ToUpper.Trim) <> -1 Then
                         bResult = 1
                     ElseIf oRow.Item("Formula").ToUpper.indexof(".PRODUCT " & sFieldName.ToUpper.Trim) <> -1 Then
                         bResult = 1
-                    ElseIf CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias = "UNIT_COST" Then
+                    ElseIf oEntityFieldDescriptor IsNot Nothing AndAlso (CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias = "ITEM_CODE" Or sFieldName = "UNIT_PRICE" Or CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias = "UNIT_COST") Then
                         If oRow.Item("Formula").ToUpper.indexof("." & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).DisplayName.ToUpper.Trim) <> -1 Then
                             bResult = 1
                         End If
@@ -75,9 +74,9 @@ Partial Public Class frmEditProducts
                     ' both read and written by one formula reports 0.
                     If oRow.Item("resultfield").toupper.indexof("[" & sFieldName.ToUpper.Trim & "]") <> -1 Then
                         bResult = 0
-                    ElseIf oRow.Item("resultfield").toupper.indexof("[" & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).DisplayName.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oEntityFieldDescriptor IsNot Nothing AndAlso oRow.Item("resultfield").toupper.indexof("[" & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).DisplayName.ToUpper.Trim & "]") <> -1 Then
                         bResult = 0
-                    ElseIf oRow.Item("resultfield").toupper.indexof("[" & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias.ToUpper.Trim & "]") <> -1 Then
+                    ElseIf oEntityFieldDescriptor IsNot Nothing AndAlso oRow.Item("resultfield").toupper.indexof("[" & CType(oEntityFieldDescriptor, MutableEntityFieldDescriptor).Alias.ToUpper.Trim & "]") <> -1 Then
                         bResult = 0
                     End If
                 Else
@@ -94,7 +93,8 @@ Partial Public Class frmEditProducts
                 End If
             Next
             Return bResult
-        Catch
+        Catch ex As Exception
+            LogError.Write(ex, "FieldCalculationType")
         End Try
 
         Return -1

@@ -101,6 +101,7 @@ Partial Public Class frmEditProducts
                     ' This flag tells the opener that its list must be reloaded.
                     NeedToRefreshList = True
                 Else
+                    NeedToRefreshList = True
                     Close()
                 End If
             End If
@@ -177,26 +178,29 @@ Partial Public Class frmEditProducts
 
             ' The nav bar and designer toolbar are hidden so they are left out of the printed
             ' image.
-            Me.usrPanelNavBar.Visible = False
-            Me.usrPanelNavBar.Visible = False
-
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-            End If
             Dim BackColor As Color = Me.BackColor
-            Me.BackColor = Color.White
-            ' DoEvents lets the form repaint with the hidden bars and white background before
-            ' PrintForm captures it. Without it the capture can still show the old look.
-            Application.DoEvents()
-            Me.PrintForm1.Print(Me)
+            Try
+                Me.usrPanelNavBar.Visible = False
+                Me.usrPanelNavBar.Visible = False
 
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
+                End If
+                Me.BackColor = Color.White
+                ' DoEvents lets the form repaint with the hidden bars and white background before
+                ' PrintForm captures it. Without it the capture can still show the old look.
+                Application.DoEvents()
+                Me.PrintForm1.Print(Me)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
 
-            ' The bars and the original background are restored after printing.
-            Me.usrPanelNavBar.Visible = True
-            Me.BackColor = BackColor
+                ' The bars and the original background are restored after printing, also when
+                ' printing fails.
+                Me.usrPanelNavBar.Visible = True
+                Me.BackColor = BackColor
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try

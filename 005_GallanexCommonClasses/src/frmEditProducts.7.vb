@@ -223,11 +223,13 @@ Partial Public Class frmEditProducts
                                 If objResults.GetType.ToString = "System.Integer" Then
                                     intTempResult = DirectCast(objResults, Integer)
                                 Else
-                                    ' When the text contains ".", everything from the dot on is
-                                    ' dropped. This truncates toward zero, e.g. 12.7 gives 12 and
-                                    ' -3.9 gives -3, unlike the rounding used for strings.
-                                    If Not objResults.ToString.IndexOf(".") = -1 Then
-                                        intTempResult = objResults.ToString.Substring(0, objResults.ToString.IndexOf("."))
+                                    ' When the text contains the culture's decimal separator,
+                                    ' everything from it on is dropped. This truncates toward zero,
+                                    ' e.g. 12.7 gives 12 and -3.9 gives -3, unlike the rounding used
+                                    ' for strings.
+                                    Dim strSep As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+                                    If Not objResults.ToString.IndexOf(strSep) = -1 Then
+                                        intTempResult = objResults.ToString.Substring(0, objResults.ToString.IndexOf(strSep))
                                     Else
                                         intTempResult = Convert.ToInt32(objResults.ToString)
                                     End If
