@@ -314,11 +314,11 @@ Public Class Preferences_Timeline
       Return Value
 
     Catch ex As Exception
-      ' After any failure, waits 3 seconds and tries the write once more. Nothing is returned
-      ' either way, even though the in-memory row may already hold the new value.
+      ' After any failure, waits 3 seconds and, if the table is loaded, tries the write once more.
+      ' Nothing is returned either way, even though the in-memory row may already hold the new value.
       Threading.Thread.Sleep(3000)
       Try
-        oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
+        If oDataSetConfig.Tables.Contains(ConfigTableName) Then oDataSetConfig.WriteXml(ConfigFilename, XmlWriteMode.WriteSchema)
       Catch exx As Exception
         LogError.Write(exx, "PreferencesDataSet:SetValue")
         Return Nothing
