@@ -123,6 +123,7 @@ Partial Public Class CustomSubEntity
 
             Dim ftpDirectory As FTPdirectory = oftpClient.ListDirectoryDetail("/pub/templates/CustomViewV5/Charts")
 
+            Dim iDownloaded As Integer = 0
             Dim files As List(Of FTPfileInfo) = ftpDirectory.GetFiles("")
             For Each ftpFile In files
                 ofrm.lblTitle.text = "Downloading Charts '" & ftpFile.Filename & "'"
@@ -133,6 +134,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Charts", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 ' Each file adds a two-second pause on the UI thread, so 20 files add 40 seconds.
                 System.Threading.Thread.Sleep(2000)
@@ -151,6 +153,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Free Addons", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -168,6 +171,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Pivots", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -185,6 +189,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Projects", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -203,6 +208,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\ReportX", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -221,6 +227,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Tables", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -239,6 +246,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Third Party", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -257,6 +265,7 @@ Partial Public Class CustomSubEntity
                 Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Views", ftpFile.Filename)
                 If sLocalFile IsNot Nothing Then
                     oftpClient.Download(ftpFile.Path & "/" & ftpFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                 End If
                 System.Threading.Thread.Sleep(2000)
             Next
@@ -264,9 +273,7 @@ Partial Public Class CustomSubEntity
 
             ofrm.Hide()
 
-            ' files is reassigned for each folder, so this count covers only the Views folder, not
-            ' the total downloaded.
-            Return files.Count
+            Return iDownloaded
         Catch wex As System.Net.WebException
             MessageBox.Show("Could not connect to the internet at this time.", "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 

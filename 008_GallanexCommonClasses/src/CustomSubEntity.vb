@@ -85,8 +85,7 @@ Partial Public Class CustomSubEntity
 
     ''' <summary>
     ''' Returns -1 if the destination folder is missing and 0 after a connection failure. Otherwise
-    ''' it returns the number of files listed under Views only, counting skipped ones, not the total
-    ''' downloaded.
+    ''' it returns the number of files downloaded from all folders.
     ''' </summary>
     Public Shared Function DownloadWebTempaltes(ByVal sDestinationFolder As String) As Integer
 
@@ -123,6 +122,7 @@ Partial Public Class CustomSubEntity
                 Dim oFTPDirectory_Views As FTPdirectory
                 Dim oFTPClient As FTPclient
                 Dim listFiles As List(Of FTPfileInfo)
+                Dim iDownloaded As Integer = 0
 
                 oFTPClient = New FTPclient("ftp://ftp.templates.example/", "YOUR_FTP_USER", "YOUR_FTP_PASSWORD")
                 oFTPDirectory_Charts = oFTPClient.ListDirectoryDetail("/pub/templates/CustomViewV5/Charts")
@@ -142,6 +142,7 @@ Partial Public Class CustomSubEntity
                     ' downloaded.
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     ' Each file adds a 2-second pause, so 30 files add a full minute.
                     Thread.Sleep(2000)
                 Next
@@ -158,6 +159,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Free Addons\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -173,6 +175,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Pivots\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -188,6 +191,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Projects\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -203,6 +207,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\ReportX\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -218,6 +223,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Tables\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -233,6 +239,7 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Third Party\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
@@ -247,12 +254,12 @@ Partial Public Class CustomSubEntity
                     Dim sLocalFile As String = GetLocalDownloadPath(sDestinationFolder & "\Views\", xFile.Filename)
                     If sLocalFile Is Nothing Then Continue For
                     oFTPClient.Download(xFile.Path & "/" & xFile.Filename, sLocalFile, True)
+                    iDownloaded += 1
                     Thread.Sleep(2000)
                 Next
 
                 .Hide()
-                ' listFiles holds only the Views listing at this point.
-                Return listFiles.Count
+                Return iDownloaded
             End With
         Catch oEx As System.Net.WebException
             ' After the message, the function falls through and returns the Integer default of 0.
