@@ -15,4 +15,17 @@ Public Class TextControlsMends89Tests
         Assert.True(CBool(Tabs.Rows(0).Item("Status")))
     End Sub
 
+    ''' <summary>A number box on a field that is not Money shows a fractional value with its fraction.</summary>
+    <Fact>
+    Sub NumberBoxShowsTheFractionOfAValue()
+        Using Box As New CustomControls.TextBoxNumericGallanex
+            Box.ACTFieldDescriptor = New Act.Framework.CustomEntities.CustomEntityFieldDescriptor()
+            Box.DecimalDigits = 2
+
+            Box.Value = 3.75D
+
+            Assert.Equal((3.75D).ToString("n2"), Box.Text)
+        End Using
+    End Sub
+
 End Class
