@@ -423,13 +423,7 @@ Public Class Preferences_StandAlone
             ' A file with no CalendarSwitch column gets all five calendar columns at once,
             ' since they are added as a set. The sync normally adds them before it saves;
             ' this check covers a dataset the sync left without them.
-            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", System.Type.GetType("System.Boolean"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDescription", System.Type.GetType("System.String"))
-            End If
+            AddCalendarColumns(ds)
 
             Return ds
 
@@ -516,13 +510,7 @@ Public Class Preferences_StandAlone
                 ds.Tables.Add(CreateSubEntitiesDataset(FileNameandPath).Tables("CustomViews").Copy())
 
             End If
-            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", System.Type.GetType("System.Boolean"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", System.Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDescription", System.Type.GetType("System.String"))
-            End If
+            AddCalendarColumns(ds)
             Dim DataRowExists As Boolean = False
             Dim dr As DataRow
             Dim CustomSubEntites() As CustomEntityDescriptor = HostFramework.CustomEntities.GetCustomSubEntities
@@ -598,6 +586,21 @@ Public Class Preferences_StandAlone
             LogError.Write(ex, "SyncSubEntitiesDataSet")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Adds the calendar columns to the CustomViews table where its CalendarSwitch column is missing;
+    ''' they are added as a set.
+    ''' </summary>
+    Private Sub AddCalendarColumns(ByVal ds As DataSet)
+        If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+            ds.Tables("CustomViews").Columns.Add("CalendarSwitch", System.Type.GetType("System.Boolean"))
+            ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", System.Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarStartDate", System.Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarEndDate", System.Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarDescription", System.Type.GetType("System.String"))
+        End If
+    End Sub
+
 #End Region
 
 End Class

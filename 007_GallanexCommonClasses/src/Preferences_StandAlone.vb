@@ -393,12 +393,7 @@ Public Class Preferences_StandAlone
             End If
 
             'adding new columns for custom standard view options
-            If dsMain.Tables("CustomViews").Columns.Item("CalendarSwitch") Is Nothing Then
-                dsMain.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
-                dsMain.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
-                dsMain.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
-                dsMain.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
-            End If
+            AddCalendarColumns(dsMain)
 
             Return dsMain
         Catch ex As Exception
@@ -463,12 +458,7 @@ Public Class Preferences_StandAlone
                 ' ds is passed ByVal, so the recreated table is added to the caller's dataset.
                 ds.Tables.Add(Me.CreateSubEntitiesDataset(file).Tables("CustomViews").Copy())
             End If
-            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
-                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
-            End If
+            AddCalendarColumns(ds)
 
             'While we are syncronising the file, if we find an object we are looking for, we flag it here.
             Dim bFoundExisting As Boolean = False
@@ -542,6 +532,19 @@ Public Class Preferences_StandAlone
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "SyncSubEntitiesDataSet")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the calendar columns to the CustomViews table where its CalendarSwitch column is missing;
+    ''' they are added as a set.
+    ''' </summary>
+    Private Sub AddCalendarColumns(ByVal ds As DataSet)
+        If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+            ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
+            ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
+        End If
     End Sub
 
 End Class

@@ -388,14 +388,7 @@ Public Class Preferences_StandAlone
             End If
             ' Older files lack the calendar columns. All five are assumed missing together; the sync
             ' adds them before it saves, and this covers a dataset the sync left without them.
-            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
-
-            End If
+            AddCalendarColumns(ds)
 
             Return ds
 
@@ -468,13 +461,7 @@ Public Class Preferences_StandAlone
                 ' The rebuilt table is added to the caller's dataset, as ds is passed ByVal.
                 ds.Tables.Add(CreateSubEntitiesDataset(xml).Tables("CustomViews").Copy())
             End If
-            If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
-                ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
-                ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
-            End If
+            AddCalendarColumns(ds)
 
 
             Dim bFound As Boolean = False
@@ -553,6 +540,20 @@ Public Class Preferences_StandAlone
             LogError.Write(ex, "SyncSubEntitiesDataSet")
             Return
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the calendar columns to the CustomViews table where its CalendarSwitch column is missing;
+    ''' they are added as a set.
+    ''' </summary>
+    Private Sub AddCalendarColumns(ByVal ds As DataSet)
+        If ds.Tables("CustomViews").Columns("CalendarSwitch") Is Nothing Then
+            ds.Tables("CustomViews").Columns.Add("CalendarSwitch", Type.GetType("System.Boolean"))
+            ds.Tables("CustomViews").Columns.Add("CalendarDataEntryForm", Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarStartDate", Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarEndDate", Type.GetType("System.String"))
+            ds.Tables("CustomViews").Columns.Add("CalendarDescription", Type.GetType("System.String"))
+        End If
     End Sub
 
 #End Region
