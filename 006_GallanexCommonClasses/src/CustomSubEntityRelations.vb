@@ -1240,29 +1240,6 @@ Public Class CustomSubEntityRelations
                     Dim aal As ActivityList = Activities.GetActivityListByGuids(HostFramework, ChildEntityID, True)
                     Return aal
 
-                    Dim intClearedCount As Integer = 0
-
-                    For Each objActivity As Activity In aal
-                        If objActivity.IsCleared Then
-                            intClearedCount += 1
-                        End If
-                    Next
-
-                    ' A status mode not listed above returns Nothing.
-                    If intClearedCount > 0 Then
-                        Dim ChildEntityID1 As Guid() = New Guid(intClearedCount - 1) {}
-
-                        Dim intClearedIndex As Integer = 0
-                        For Each objActivity As Activity In aal
-                            If objActivity.IsCleared Then
-                                ChildEntityID1(intClearedIndex) = objActivity.ActivityId
-                                intClearedIndex += 1
-
-                            End If
-                        Next
-                        Return Activities.GetActivityListByGuids(HostFramework, ChildEntityID1, True)
-                    End If
-
             End Select
 
 
