@@ -115,12 +115,12 @@ Public Class frmSelectValue
     Private Sub cboProcess_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProcess.SelectedIndexChanged
         Try
             Me.cboStage.Items.Clear()
-            ' The selected Process is enumerated as its stages. The first stage is then selected,
-            ' and a process with no stages makes that throw.
+            ' The selected Process is enumerated as its stages. The first stage, if any, is then
+            ' selected.
             For Each aStage As Stage In CType(Me.cboProcess.SelectedItem, IEnumerable)
                 Me.cboStage.Items.Add(aStage)
             Next
-            If Me.cboStage.SelectedIndex = -1 Then Me.cboStage.SelectedIndex = 0
+            If Me.cboStage.SelectedIndex = -1 AndAlso Me.cboStage.Items.Count > 0 Then Me.cboStage.SelectedIndex = 0
         Catch Ex As Exception
             Throw (Ex)
         End Try
