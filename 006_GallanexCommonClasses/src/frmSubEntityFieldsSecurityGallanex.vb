@@ -419,7 +419,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
                 End Select
 
                 'Add Row
-                dt.Rows.Add(New Object() {u.Name, Access, u.Permission})
+                dt.Rows.Add(New Object() {u.Name, Access, BasedOn})
             Next
 
             GridEX1.SetDataBinding(dt, "")
@@ -480,7 +480,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
                 End Select
 
                 'Add Row
-                dt.Rows.Add(New Object() {t.Name, Access, t.Permission})
+                dt.Rows.Add(New Object() {t.Name, Access, BasedOn})
             Next
 
             GridEX2.SetDataBinding(dt, "")
