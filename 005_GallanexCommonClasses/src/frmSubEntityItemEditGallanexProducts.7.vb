@@ -67,9 +67,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             End If
 
             If objResults IsNot Nothing Then
-                ' NaN and Infinity text, compared without regard to case, becomes "0", so
-                ' numeric fields receive zero instead of failing conversion.
-                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Then objResults = "0"
+                ' NaN, Infinity and -Infinity text, compared without regard to case, becomes "0",
+                ' so numeric fields receive zero instead of failing conversion.
+                If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Or objResults.ToString.ToUpper = "-Infinity".ToUpper Then objResults = "0"
             End If
 
 
@@ -83,10 +83,10 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                      FieldDataType.LongString,
                      FieldDataType.Internet
                     Try
-                        ' In VB's late-bound comparison an empty string equals Nothing, so an
-                        ' empty result takes the Else branch, the same as a bad expression.
-                        ' And does not short-circuit, so both sides are always evaluated.
-                        If isTxtExpressionGood And (objResults <> Nothing) Then
+                        ' Only a missing result takes the Else branch, the same as a bad
+                        ' expression; a result of 0 is written as "0". And does not
+                        ' short-circuit, so both sides are always evaluated.
+                        If isTxtExpressionGood And (objResults IsNot Nothing) Then
                             Dim objData As String = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 objData = objResults.ToString
@@ -207,12 +207,14 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                                 ' String results pass through Decimal and Math.Round, which
                                 ' rounds halves to even: "2.5" gives 2 and "3.5" gives 4.
                                 dtResults = Convert.ToInt32(Math.Round(Convert.ToDecimal(CType(objResults.ToString, String))).ToString)
-                            ElseIf objResults.GetType.ToString = "System.Integer" Then
+                            ElseIf objResults.GetType.ToString = "System.Int32" Then
                                 dtResults = DirectCast(objResults, Int32)
+                            ElseIf TypeOf objResults Is Double OrElse TypeOf objResults Is Single OrElse TypeOf objResults Is Decimal Then
+                                ' Rounded the same way as a string result.
+                                dtResults = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                             Else
-                                ' Values that are not strings are cut at the first ".", so a
-                                ' Double 7.9 becomes 7 and -7.9 becomes -7. The string "7.9"
-                                ' in the branch above rounds to 8 instead.
+                                ' Other values that are not strings are cut at the first ".", so
+                                ' 7.9 becomes 7 and -7.9 becomes -7.
                                 If objResults.ToString.IndexOf(".") <> -1 Then
                                     dtResults = CType(objResults.ToString.Substring(0, objResults.ToString.IndexOf(".")), Int32)
                                 Else

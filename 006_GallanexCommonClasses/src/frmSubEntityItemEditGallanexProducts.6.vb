@@ -95,12 +95,12 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                     ' LIKE '%x%' is a substring match, so a field aliased "Qty" also selects every
                     ' formula that mentions "QtyShipped". Rows come back sorted by OrderID either
                     ' way.
-                    drMathRows = oDSMathFunctions.Tables(0).Select("(Formula LIKE '%" + fieldDescriptor.alias + "%') " & _
-                                                                   " OR (Formula LIKE '%" + fieldDescriptor.DisplayName + "%')", "OrderID")
+                    drMathRows = oDSMathFunctions.Tables(0).Select("(Formula LIKE '%" + strFieldAlias.Replace("'", "''") + "%') " & _
+                                                                   " OR (Formula LIKE '%" + strFieldDisplayName.Replace("'", "''") + "%')", "OrderID")
                 ElseIf strFieldAlias IsNot Nothing Then
-                    drMathRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strFieldAlias + "%'", "OrderID")
+                    drMathRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strFieldAlias.Replace("'", "''") + "%'", "OrderID")
                 ElseIf strFieldDisplayName IsNot Nothing Then
-                    drMathRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strFieldDisplayName + "%'", "OrderID")
+                    drMathRows = oDSMathFunctions.Tables(0).Select("Formula LIKE '%" + strFieldDisplayName.Replace("'", "''") + "%'", "OrderID")
                 Else
                     'Something's wrong
                     drMathRows = oDSMathFunctions.Tables(0).Select("", "OrderID")
@@ -188,9 +188,9 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
             'Make sure the returned value (if there is one) is not alphanumeric text 
             If Not (objResults Is Nothing) Then
-                ' The test is textual and matches only these two spellings, in any letter case. A
+                ' The test is textual and matches only these three spellings, in any letter case. A
                 ' division by zero in a Double formula yields "Infinity" and is written as 0.
-                If (objResults.ToString.ToUpper = "NaN".ToUpper) Or (objResults.ToString.ToUpper = "Infinity".ToUpper) Then
+                If (objResults.ToString.ToUpper = "NaN".ToUpper) Or (objResults.ToString.ToUpper = "Infinity".ToUpper) Or (objResults.ToString.ToUpper = "-Infinity".ToUpper) Then
                     objResults = "0"
                 End If
             End If
@@ -205,7 +205,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                     Try
 
                         'Format as string
-                        If isTxtExpressionGood And (objResults <> Nothing) Then
+                        If isTxtExpressionGood And (objResults IsNot Nothing) Then
                             Dim objValue As String = Nothing
                             If objResults.GetType.ToString = "System.String" Then
                                 objValue = objResults.ToString
@@ -356,11 +356,13 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                             Dim objValue As New Int32
                             If objResults.GetType.ToString = "System.String" Then
                                 ' A string result is rounded, and Math.Round rounds halves to even
-                                ' ("2.5" gives 2, "3.5" gives 4). A non-string such as Double 7.9
-                                ' goes to the branch below and is truncated to 7.
+                                ' ("2.5" gives 2, "3.5" gives 4). A Double, Single or Decimal
+                                ' result is rounded the same way.
                                 objValue = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                            ElseIf objResults.GetType.ToString = "System.Integer" Then
+                            ElseIf objResults.GetType.ToString = "System.Int32" Then
                                 objValue = CType(objResults, Int32)
+                            ElseIf TypeOf objResults Is Double OrElse TypeOf objResults Is Single OrElse TypeOf objResults Is Decimal Then
+                                objValue = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                             Else
                                 ' Truncates at the first "." rather than rounding, so -7.9 gives
                                 ' -7.

@@ -2225,8 +2225,8 @@ Public Class frmSubEntityItemEditGallanexProducts
                 End If
 
                 If objResults IsNot Nothing Then
-                    ' NaN and Infinity results are replaced with "0" before conversion.
-                    If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Then
+                    ' NaN, Infinity and -Infinity results are replaced with "0" before conversion.
+                    If objResults.ToString.ToUpper = "NaN".ToUpper Or objResults.ToString.ToUpper = "Infinity".ToUpper Or objResults.ToString.ToUpper = "-Infinity".ToUpper Then
                         objResults = "0"
                     End If
                 End If
@@ -2235,11 +2235,10 @@ Public Class frmSubEntityItemEditGallanexProducts
                     Case 1, 2, 3, 4, 5, 6, 16, 17 'Text
                         Try
                             Dim sTest As String = Nothing
-                            ' Under late binding, a result of 0 or an empty string compares equal
-                            ' to Nothing, so it takes the Else branch like a missing result. For
-                            ' text fields that clears the control. CalculateProductMathFunctions
-                            ' always passes True for isTxtExpressionGood.
-                            If isTxtExpressionGood And objResults <> Nothing Then
+                            ' Only a missing result clears the control; a result of 0 is written
+                            ' as "0". CalculateProductMathFunctions always passes True for
+                            ' isTxtExpressionGood.
+                            If isTxtExpressionGood And objResults IsNot Nothing Then
                                 If objResults.GetType.ToString = "System.String" Then
                                     sTest = objResults.ToString()
                                 Else
@@ -2320,11 +2319,14 @@ Public Class frmSubEntityItemEditGallanexProducts
                                     ' Math.Round on a Decimal rounds half to even: "2.5" gives 2
                                     ' and "3.5" gives 4.
                                     sTest = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults.ToString)).ToString)
-                                ElseIf objResults.GetType.ToString = "System.Integer" Then
+                                ElseIf objResults.GetType.ToString = "System.Int32" Then
                                     sTest = CInt(objResults)
+                                ElseIf TypeOf objResults Is Double OrElse TypeOf objResults Is Single OrElse TypeOf objResults Is Decimal Then
+                                    ' Rounded the same way as a string result.
+                                    sTest = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                                 Else
-                                    ' Other numeric results are cut at the decimal point, not
-                                    ' rounded: 7.9 gives 7.
+                                    ' Other results are cut at the decimal point, not rounded:
+                                    ' "7.9" as any other type gives 7.
                                     If objResults.ToString.IndexOf(".") <> -1 Then
                                         sTest = CInt(objResults.ToString.Substring(0, objResults.ToString.IndexOf(".")))
                                     Else
