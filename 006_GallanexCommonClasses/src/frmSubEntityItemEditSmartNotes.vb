@@ -747,8 +747,8 @@ Public Class frmSubEntityItemEditSmartNotes
     ''' <summary>
     ''' Starts a drag from the top panel. start_point is kept as the offset from the window's outer
     ''' corner, not the panel's client corner, because Location is set in outer-window coordinates.
-    ''' With a sizable border, e = (50, 10), a frame border of 4 and a caption of 23 give
-    ''' start_point = (54, 37).
+    ''' With a sizable border and no title bar, e = (50, 10) and a frame border of 4 give
+    ''' start_point = (54, 14).
     ''' </summary>
     Private Sub Form_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
@@ -758,8 +758,7 @@ Public Class frmSubEntityItemEditSmartNotes
                     start_point = New Point(e.X, e.Y)
                 Else
                     start_point = New Point(e.X + SystemInformation.FrameBorderSize.Width, _
-                        e.Y + SystemInformation.CaptionHeight + _
-                        SystemInformation.FrameBorderSize.Width)
+                        e.Y + SystemInformation.FrameBorderSize.Width)
                 End If
                 StickWindow()
             Else
