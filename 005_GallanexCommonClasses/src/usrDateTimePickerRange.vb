@@ -218,7 +218,6 @@ Public Class usrDateTimePickerRange
             cboDuration.Items.Add(getDurationItem(180))
             cboDuration.Items.Add(getDurationItem(240))
             cboDuration.Items.Add(getDurationItem(1440))
-            cboDuration.Items.Add(getDurationItem(1440))
             cboDuration.Items.Add(getDurationItem(2880))
             cboDuration.Items.Add(getDurationItem(4320))
             cboDuration.Items.Add(getDurationItem(5760))

@@ -316,7 +316,6 @@ Public Class usrDateTimePickerRange
             Me.cboDuration.Items.Add(getDurationItem(180))
             Me.cboDuration.Items.Add(getDurationItem(240))
             Me.cboDuration.Items.Add(getDurationItem(1440))
-            Me.cboDuration.Items.Add(getDurationItem(1440))
             Me.cboDuration.Items.Add(getDurationItem(2880))
             Me.cboDuration.Items.Add(getDurationItem(4320))
             Me.cboDuration.Items.Add(getDurationItem(5760))

@@ -240,18 +240,19 @@ Public Class usrDateTimeRange
     End Property
     Friend Function LoadPreferences() As Boolean
         Try
-            Dim frm As New wzdSelectDateRange(Me.HostFramework, Preferences, ACTTableName.TBL_CUSTOM, Me.EntityName,
+            Using frm As New wzdSelectDateRange(Me.HostFramework, Preferences, ACTTableName.TBL_CUSTOM, Me.EntityName,
                 Me.ColumnNameStart, Me.ColumnNameEnd, Me.ColumnNameDuration)
 
-            ' The three column names change only on OK. Cancelling leaves them as they were
-            ' and returns False.
-            If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ColumnNameStart = frm.GetFieldStart
-                ColumnNameEnd = frm.GetFieldEnd
-                ColumnNameDuration = frm.GetFieldDuration
-            Else
-                Return False
-            End If
+                ' The three column names change only on OK. Cancelling leaves them as they were
+                ' and returns False.
+                If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    ColumnNameStart = frm.GetFieldStart
+                    ColumnNameEnd = frm.GetFieldEnd
+                    ColumnNameDuration = frm.GetFieldDuration
+                Else
+                    Return False
+                End If
+            End Using
 
             RunDesignerWizard = False
 
@@ -617,11 +618,11 @@ Public Class usrDateTimeRange
             ' Editor handlers stay detached during the write and are attached again only on
             ' the normal path. After an exception they remain detached.
             Me.RemoveHandlers()
-            ' The value written comes from the WinForms picker bcStartDate, not from the
-            ' DevExpress dteStartDate editor that the edit handlers track. This local shadows
+            ' The value written is StartDateTime, which the edit handlers build from the
+            ' DevExpress date and time editors. This local shadows
             ' the field of the same name.
-            Dim dteStartDate As DateTime = bcStartDate.Value
-            If DBFieldStart.IsReadOnly = False Then
+            Dim dteStartDate As DateTime = StartDateTime
+            If DBFieldStart IsNot Nothing AndAlso DBFieldStart.IsReadOnly = False Then
 
                 Select Case TableTypeActive
                     Case ACTTableName.LST_CONTACT
@@ -668,12 +669,12 @@ Public Class usrDateTimeRange
                     Case ACTTableName.TBL_CUSTOM
                         If DBFieldStart IsNot Nothing Then
                             If Me.EntityBindingSource.Current IsNot Nothing Then
-                                ' An empty picker value (MinValue) clears the start field and
-                                ' sets the duration to 0. DBFieldDuration must resolve for
-                                ' that call.
+                                ' An empty start (MinValue) clears the start field and
+                                ' sets the duration to 0 when a duration field
+                                ' resolves.
                                 If dteStartDate = Date.MinValue Then
                                     DBFieldStart.SetValue(Me.EntityBindingSource.Current, Nothing)
-                                    DBFieldDuration.SetValue(Me.EntityBindingSource.Current, 0)
+                                    If DBFieldDuration IsNot Nothing Then DBFieldDuration.SetValue(Me.EntityBindingSource.Current, 0)
                                 Else
                                     DBFieldStart.SetValue(Me.EntityBindingSource.Current, dteStartDate)
                                     If DBFieldDuration IsNot Nothing Then
@@ -695,10 +696,10 @@ Public Class usrDateTimeRange
         Try
             If Me.DesignMode Then Exit Sub
             Me.RemoveHandlers()
-            ' This local starts at DateTime.MinValue and is the value passed to every branch
-            ' below. In the TBL_CUSTOM branch it therefore takes the clearing path.
-            Dim dteStartDate As DateTime = DateTime.MinValue
-            If DBFieldEnd.IsReadOnly = False Then
+            ' This local takes EndDateTime and is the value passed to every branch
+            ' below. In the TBL_CUSTOM branch an empty end (MinValue) takes the clearing path.
+            Dim dteStartDate As DateTime = EndDateTime
+            If DBFieldEnd IsNot Nothing AndAlso DBFieldEnd.IsReadOnly = False Then
 
                 Select Case TableTypeActive
                     Case ACTTableName.LST_CONTACT
@@ -744,7 +745,7 @@ Public Class usrDateTimeRange
                             If Me.EntityBindingSource.Current IsNot Nothing Then
                                 If dteStartDate = Date.MinValue Then
                                     DBFieldEnd.SetValue(Me.EntityBindingSource.Current, Nothing)
-                                    DBFieldDuration.SetValue(Me.EntityBindingSource.Current, 0)
+                                    If DBFieldDuration IsNot Nothing Then DBFieldDuration.SetValue(Me.EntityBindingSource.Current, 0)
                                 Else
                                     DBFieldEnd.SetValue(Me.EntityBindingSource.Current, dteStartDate)
                                     If DBFieldDuration IsNot Nothing Then
@@ -820,6 +821,8 @@ Public Class usrDateTimeRange
                 Case ACTTableName.TBL_ACTIVITY
 
             End Select
+            dteStartDate.DateTime = StartDateTime
+            dteStartTime.DateTime = StartDateTime
         Catch ex As Exception
             LogError.Write(ex, "BaseControl:GetValueStart")
         End Try
@@ -830,9 +833,9 @@ Public Class usrDateTimeRange
             If Me.ParentForm Is Nothing Then Exit Sub
             Me.RemoveHandlers()
 
-            ' With no end field, the method returns while the editor handlers are still
-            ' detached, and GetValuesBoth does not attach them again.
-            If DBFieldEnd Is Nothing Then Exit Sub
+            ' With no end field, the editor handlers are attached again before the method
+            ' returns.
+            If DBFieldEnd Is Nothing Then Me.AddHandlers() : Exit Sub
             Select Case TableTypeActive
                 Case ACTTableName.TBL_CONTACT
                     If TableType = ACTTableName.TBL_CONTACT Then
@@ -875,6 +878,7 @@ Public Class usrDateTimeRange
                 Case ACTTableName.TBL_ACTIVITY
 
             End Select
+            UpdateDuration()
             Me.AddHandlers()
         Catch ex As Exception
             LogError.Write(ex, "BaseControl:GetValue")
@@ -893,6 +897,7 @@ Public Class usrDateTimeRange
     Private Sub AddhandlersACT()
         ' Act events are never wired in the designer.
         If Me.DesignMode Then Exit Sub
+        Me.RemoveHandlersACT()
 
         Try
             If Not Me.HostApplication Is Nothing Then
@@ -904,9 +909,12 @@ Public Class usrDateTimeRange
                 If TableType = ACTTableName.TBL_CONTACT Then
                     AddHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                     AddHandler Me.HostApplication.CurrentContactChanged, RefreshDetailsEventHandler
-                    ' This hooks Updated on the contact object that is current right now. A
-                    ' later contact change does not move the subscription to the new contact.
-                    If Me.TableTypeParent = ACTTableName.TBL_COMPANY Then AddHandler CType(Me.HostApplication.ApplicationState.CurrentContact, Act.Framework.MutableEntities.MutableEntity).Updated, RefreshContacEventHandler
+                    ' This hooks Updated on the contact object that is current right now, and a
+                    ' later contact change moves the subscription to the new contact.
+                    If Me.TableTypeParent = ACTTableName.TBL_COMPANY Then
+                        HookCurrentContactUpdated()
+                        AddHandler Me.HostApplication.CurrentContactChanged, AddressOf ACTAPP_CurrentContactChanged
+                    End If
                 End If
                 If TableType = ACTTableName.TBL_COMPANY Then
                     AddHandler Me.HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
@@ -933,11 +941,12 @@ Public Class usrDateTimeRange
         Try
             If Not Me.HostApplication Is Nothing Then
                 RemoveHandler Me.HostApplication.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
-                ' The Updated handler can only be removed from the contact that is current
-                ' now, which may not be the one it was added to.
-                If Not Me.HostApplication.ApplicationState.CurrentContact Is Nothing Then
-                    RemoveHandler CType(Me.HostApplication.ApplicationState.CurrentContact, Act.Framework.MutableEntities.MutableEntity).Updated, RefreshContacEventHandler
+                ' The Updated handler is removed from the contact it was added to.
+                If _hookedContact IsNot Nothing Then
+                    RemoveHandler _hookedContact.Updated, RefreshContacEventHandler
+                    _hookedContact = Nothing
                 End If
+                RemoveHandler Me.HostApplication.CurrentContactChanged, AddressOf ACTAPP_CurrentContactChanged
                 RemoveHandler Me.HostApplication.CurrentContactChanged, RefreshListDetailsEventHandler
                 RemoveHandler Me.HostApplication.CurrentContactChanged, RefreshDetailsEventHandler
                 RemoveHandler Me.HostApplication.CurrentCompanyChanged, RefreshListDetailsEventHandler
@@ -952,6 +961,21 @@ Public Class usrDateTimeRange
         Catch ex As Exception
             LogError.Write(ex, "baseControl:RemoveHandlers:HostApplication")
         End Try
+    End Sub
+    Private Sub HookCurrentContactUpdated()
+        If _hookedContact IsNot Nothing Then RemoveHandler _hookedContact.Updated, RefreshContacEventHandler
+        _hookedContact = TryCast(Me.HostApplication.ApplicationState.CurrentContact, MutableEntity)
+        If _hookedContact IsNot Nothing Then AddHandler _hookedContact.Updated, RefreshContacEventHandler
+    End Sub
+    Private Sub ACTAPP_CurrentContactChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            HookCurrentContactUpdated()
+        Catch ex As Exception
+            LogError.Write(ex, "BaseControl:ACTAPP_CurrentContactChanged")
+        End Try
+    End Sub
+    Private Sub usrDateTimeRange_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        Me.RemoveHandlersACT()
     End Sub
     Private Sub ACTAppState_LayoutChanging(ByVal layoutFileInfo As LayoutFileInfo, ByVal cea As CancelEventArgs)
         Try
@@ -1034,6 +1058,7 @@ Public Class usrDateTimeRange
     Private RefreshContacEventHandler As MutableEntity.UpdatedEventHandler = AddressOf Me.GetValuesBoth
     Private RefreshListDetailsEventHandler As EventHandler = AddressOf Me.GetValuesBoth
     Private RefreshDetailsEventHandler As EventHandler = AddressOf Me.Math_CurrentContactChanged
+    Private _hookedContact As MutableEntity
     Private _HostApplication As Act.UI.ActApplication
     Private _HostFramework As ActFramework
     Dim _EntityIDFieldDescriptor As CustomEntityFieldDescriptor = Nothing
@@ -1126,7 +1151,6 @@ Public Class usrDateTimeRange
             cboDurationValue.Items.Add(getDurationItem(180))
             cboDurationValue.Items.Add(getDurationItem(240))
             cboDurationValue.Items.Add(getDurationItem(1440))
-            cboDurationValue.Items.Add(getDurationItem(1440))
             cboDurationValue.Items.Add(getDurationItem(2880))
             cboDurationValue.Items.Add(getDurationItem(4320))
             cboDurationValue.Items.Add(getDurationItem(5760))
@@ -1204,9 +1228,9 @@ Public Class usrDateTimeRange
             ' The duration is rebuilt from whole seconds, so 00:13:00 becomes 00:13:01.
             TimeSpanEdit1.TimeSpan = New TimeSpan(0, 0, CInt(TimeSpanEdit1.TimeSpan.TotalSeconds + 1))
 
-            ' Only the time editor's full DateTime is used here, not the date editor. The end
+            ' The date comes from the date editor and the time of day from the time editor. The end
             ' is that value plus the fractional minutes: 09:00 plus 00:13:30 gives 09:13:30.
-            StartDateTime = dteStartTime.DateTime
+            StartDateTime = dteStartDate.DateTime.Date + dteStartTime.DateTime.TimeOfDay
             EndDateTime = StartDateTime.AddMinutes(TimeSpanEdit1.TimeSpan.TotalMinutes)
             UpdateDuration()
             ' The background alternates between white and a light yellow on every tick, so the

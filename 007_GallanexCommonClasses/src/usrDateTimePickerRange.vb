@@ -141,7 +141,6 @@ Public Class usrDateTimePickerRange
         cboDuration.Items.Add(getDurationItem(180))
         cboDuration.Items.Add(getDurationItem(240))
         cboDuration.Items.Add(getDurationItem(60 * 24))
-        cboDuration.Items.Add(getDurationItem(60 * 24))
         cboDuration.Items.Add(getDurationItem(2 * (60 * 24)))
         cboDuration.Items.Add(getDurationItem(3 * (60 * 24)))
         cboDuration.Items.Add(getDurationItem(4 * (60 * 24)))

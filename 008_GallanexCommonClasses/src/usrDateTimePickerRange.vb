@@ -629,7 +629,6 @@ Public Class usrDateTimePickerRange
             Me.cboDuration.Items.Add(getDurationItem(60 * 3))
             Me.cboDuration.Items.Add(getDurationItem(60 * 4))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24))
-            Me.cboDuration.Items.Add(getDurationItem(60 * 24))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 2))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 3))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 4))
