@@ -335,15 +335,17 @@ Public Class wzdActivityButtons
     End Sub
 
     ''' <summary>
-    ''' Writes every control back to the button. An activity type and an offset type must be
-    ''' selected, because SelectedItem.Value is read from both without a null check.
+    ''' Writes every control back to the button. An offset type must be selected, because
+    ''' SelectedItem.Value is read from it without a null check.
     ''' </summary>
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Try
 
             ' An empty box is saved as "_blank".
             ButtonActivityGallanex.ButtonText = IIf(txtButtonText.Text = "", "_blank", txtButtonText.Text)
-            ButtonActivityGallanex.Activity_Type = cboActivityType.SelectedItem.Value
+            If Not cboActivityType.SelectedItem Is Nothing Then
+                ButtonActivityGallanex.Activity_Type = cboActivityType.SelectedItem.Value
+            End If
             If Not cboAnchorField.SelectedItem Is Nothing Then
                 ButtonActivityGallanex.Activity_AnchorField = cboAnchorField.SelectedItem.Value
             Else
@@ -392,7 +394,9 @@ Public Class wzdActivityButtons
             If ofd.ShowDialog() = DialogResult.OK Then
                 Using read As New System.IO.FileStream(ofd.FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
-                    uiBtnDesign.ImageOptions.Image = Image.FromStream(read)
+                    Using img As Image = Image.FromStream(read)
+                        uiBtnDesign.ImageOptions.Image = New Bitmap(img)
+                    End Using
 
                 End Using
             End If
