@@ -12,7 +12,7 @@ Public Class wzdAdjustForm
 
         ' Assign the host before loading, because setting the controls raises their change
         ' handlers, which write to HostApplication.
-        HostApplication = hostApplication
+        Me.HostApplication = hostApplication
         LoadSettings()
 
 
