@@ -64,7 +64,7 @@ Public Class wzdCode
             ' root, then the support folder, then "Gallanex.UI.Toolkit\".
             Me.Preferences = New Preferences_Impact(GallanexEnumorators.GetPreferencePath() + "\" & Gallanex.Common.Utilities.GallanexEnumorators.GallanexSupportFolder & "Gallanex.UI.Toolkit\", Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString(), Me.HostFramework.CurrentDatabase)
         Catch ex As Exception
-
+            LogError.Write(ex, "EditorCode:New")
         End Try
 
     End Sub
@@ -116,17 +116,16 @@ Public Class wzdCode
     ''' </summary>
     Private Sub uiBtnCreateActivity_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uiBtnCreateActivity.Click
         Dim stBuilder As StringBuilder = GenerateCannedRoutineString()
-        RTFCodeEdit.Text = stBuilder.ToString
+        If stBuilder IsNot Nothing Then RTFCodeEdit.Text = stBuilder.ToString
     End Sub
 
     Private Function GenerateCannedRoutineString() As StringBuilder
         Try
             Dim wordingBuilder As New StringBuilder
 
-            ' Only the exact value "C#" selects the first branch. Any other value, including
+            ' Only the exact value "C#" selects the C# branch. Any other value, including
             ' an unset preference, takes the Visual Basic branch.
-            If Preferences.GetValue("MathFormula.Language") = "C#" Then
-            Else
+            If Preferences.GetValue("MathFormula.Language") <> "C#" Then
                 wordingBuilder.Append("'--------------------------------" + vbCrLf)
                 wordingBuilder.Append("' Create the default date the" + vbCrLf)
                 wordingBuilder.Append("' activity will be scheduled on" + vbCrLf)
@@ -142,23 +141,24 @@ Public Class wzdCode
                 wordingBuilder.Append("' Create the New Activity " + vbCrLf)
                 wordingBuilder.Append("'--------------------------------" + vbCrLf)
                 wordingBuilder.Append("Common.Classes.Activities.NewActivity(HostFramework, aActivityType, ""Regarding Text"", Common.Classes.Activities.EditStyle.ACT)" + vbCrLf)
-            End If
+            Else
 
-            wordingBuilder.Append("// -------------------------------- " + vbCrLf)
-            wordingBuilder.Append("// Create the default date the " + vbCrLf)
-            wordingBuilder.Append("// activity will be scheduled on " + vbCrLf)
-            wordingBuilder.Append("// -------------------------------- " + vbCrLf)
-            wordingBuilder.Append("DateTime DateValue = Microsoft.VisualBasic.DateAndTime.Now.Date; " + vbCrLf)
-            wordingBuilder.Append(" " + vbCrLf)
-            wordingBuilder.Append("// -------------------------------- " + vbCrLf)
-            wordingBuilder.Append("// Create an Activity type of TO-DO" + vbCrLf)
-            wordingBuilder.Append("// --------------------------------" + vbCrLf)
-            wordingBuilder.Append("ACT.Framework.Activities.ActivityType aActivityType = HostFramework.Activities.GetActivityType(2);" + vbCrLf)
-            wordingBuilder.Append("" + vbCrLf)
-            wordingBuilder.Append("// --------------------------------" + vbCrLf)
-            wordingBuilder.Append("// Create the New Activity " + vbCrLf)
-            wordingBuilder.Append("// --------------------------------" + vbCrLf)
-            wordingBuilder.Append("Common.Classes.Activities.NewActivity(HostFramework, aActivityType, ""Regarding Text"", Common.Classes.Activities.EditStyle.ACT);" + vbCrLf)
+                wordingBuilder.Append("// -------------------------------- " + vbCrLf)
+                wordingBuilder.Append("// Create the default date the " + vbCrLf)
+                wordingBuilder.Append("// activity will be scheduled on " + vbCrLf)
+                wordingBuilder.Append("// -------------------------------- " + vbCrLf)
+                wordingBuilder.Append("DateTime DateValue = Microsoft.VisualBasic.DateAndTime.Now.Date; " + vbCrLf)
+                wordingBuilder.Append(" " + vbCrLf)
+                wordingBuilder.Append("// -------------------------------- " + vbCrLf)
+                wordingBuilder.Append("// Create an Activity type of TO-DO" + vbCrLf)
+                wordingBuilder.Append("// --------------------------------" + vbCrLf)
+                wordingBuilder.Append("ACT.Framework.Activities.ActivityType aActivityType = HostFramework.Activities.GetActivityType(2);" + vbCrLf)
+                wordingBuilder.Append("" + vbCrLf)
+                wordingBuilder.Append("// --------------------------------" + vbCrLf)
+                wordingBuilder.Append("// Create the New Activity " + vbCrLf)
+                wordingBuilder.Append("// --------------------------------" + vbCrLf)
+                wordingBuilder.Append("Common.Classes.Activities.NewActivity(HostFramework, aActivityType, ""Regarding Text"", Common.Classes.Activities.EditStyle.ACT);" + vbCrLf)
+            End If
 
             Return wordingBuilder
         Catch ex As Exception
@@ -176,16 +176,16 @@ Public Class wzdCode
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim stBuilder As StringBuilder = GenerateCannedRoutineFieldValue()
-        RTFCodeEdit.Text = stBuilder.ToString
+        If stBuilder IsNot Nothing Then RTFCodeEdit.Text = stBuilder.ToString
     End Sub
 
     Private Function GenerateCannedRoutineFieldValue() As StringBuilder
         Try
             Dim wordingBuilder As New StringBuilder
 
-            ' When the language is not "C#", nothing is appended. The builder comes back
+            ' When the language is "C#", nothing is appended. The builder comes back
             ' empty, so the click clears the editor.
-            If Preferences.GetValue("MathFormula.Language") = "C#" Then
+            If Preferences.GetValue("MathFormula.Language") <> "C#" Then
 
                 wordingBuilder.Append("'--------------------------------------------------" + vbCrLf)
                 wordingBuilder.Append("' Get the form the user is working on" + vbCrLf)
