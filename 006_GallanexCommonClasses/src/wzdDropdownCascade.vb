@@ -540,7 +540,7 @@ Public Class wzdDropdownCascade
                                     End If
 
                                     'Remove the pick list from the field
-                                    Dim oCED As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityManager.ManagedEntity.Name)
+                                    Dim oCED As CustomEntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, em.ManagedEntity.Name)
                                     Dim ofd As ACT.Framework.Database.FieldDescriptor = CustomSubEntity.GetFieldDescriptorFromCustomFieldDescriptor(HostFramework, em, fd)
                                     CustomSubEntity.SubEntityFieldEdit(HostFramework, ofd, oCED)
 
@@ -618,6 +618,7 @@ Public Class wzdDropdownCascade
         Try
             Dim index As Integer = lbVisible.SelectedIndex
             Dim field As ObjectNamed = CType(lbVisible.SelectedItem, ObjectNamed)
+            If index < 1 Then Return
             aryVisibleFields.Remove(field)
             aryVisibleFields.Insert(index - 1, field)
             FillVisibleList()
@@ -633,6 +634,7 @@ Public Class wzdDropdownCascade
         Try
             Dim index As Integer = lbVisible.SelectedIndex
             Dim field As ObjectNamed = CType(lbVisible.SelectedItem, ObjectNamed)
+            If index >= aryVisibleFields.Count - 1 Then Return
             aryVisibleFields.Remove(field)
             aryVisibleFields.Insert(index + 1, field)
             FillVisibleList()
