@@ -113,7 +113,7 @@ Partial Public Class wzdFolderPicker
                 Me.cboResults1.Items.Add(objHistoryType.Name)
             Next
             Me.cboResults1.SelectedItem = Me.usrExplorerControl.usrExplorer_Results
-            If cboResults1.SelectedIndex = -1 Then
+            If cboResults1.SelectedIndex = -1 AndAlso cboResults1.Items.Count > 0 Then
                 Me.cboResults1.SelectedIndex = 0
             End If
             ' Checking this fires the handler that enables the type and result lists; otherwise
@@ -147,6 +147,7 @@ Partial Public Class wzdFolderPicker
             AddHandler Me.cboTypes.SelectedIndexChanged, AddressOf cboTypes1_SelectedIndexChanged
 
         Catch ex As Exception
+            Utilities.LogError.Write(ex, "PopulateHistoryButtons")
         End Try
 
 
@@ -162,7 +163,9 @@ Partial Public Class wzdFolderPicker
             For Each objHistoryType As Act.Framework.Histories.HistoryType In objHistoryTypes
                 Me.cboResults1.Items.Add(objHistoryType.Name)
             Next
-            Me.cboResults1.SelectedIndex = 0
+            If Me.cboResults1.Items.Count > 0 Then
+                Me.cboResults1.SelectedIndex = 0
+            End If
 
             Me.cboRegarding.DataSource = Me.HostFramework.Activities.GetRegardingPicklist(Me.HostFramework.Activities.GetActivityType(Me.cboTypes.SelectedItem)).Items
             Me.cboRegarding.SelectedItem = -1
@@ -170,6 +173,7 @@ Partial Public Class wzdFolderPicker
             Me.cboRegarding.Text = ""
 
         Catch ex As Exception
+            Utilities.LogError.Write(ex, "cboTypes1_SelectedIndexChanged")
         End Try
 
 
