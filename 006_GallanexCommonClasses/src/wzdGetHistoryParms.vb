@@ -24,7 +24,7 @@ Public Class wzdGetHistoryParms
     End Property
     Public ReadOnly Property getColor() As String
         Get
-            Return Me.cboColor.SelectedText
+            Return Me.cboColor.Text
         End Get
     End Property
     ''' <summary>
@@ -209,7 +209,7 @@ Public Class wzdGetHistoryParms
                 Me.cboResults1.Items.Add(ht.Name)
             Next
 
-            cboResults1.SelectedIndex = 0
+            If Me.cboResults1.Items.Count > 0 Then cboResults1.SelectedIndex = 0
 
             Me.cboRegarding.DataSource = HostFramework.Activities.GetRegardingPicklist(HostFramework.Activities.GetActivityType(cboTypes.SelectedItem)).Items
             Me.cboRegarding.SelectedItem = -1
@@ -217,7 +217,7 @@ Public Class wzdGetHistoryParms
             Me.cboRegarding.Text = ""
 
         Catch ex As Exception
-
+            LogError.Write(ex, "cboTypes1_SelectedIndexChanged")
         End Try
     End Sub
 
@@ -250,7 +250,9 @@ Public Class wzdGetHistoryParms
             imgFileDiag.Title = "Impact Suite"
             If imgFileDiag.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Using fs As New System.IO.FileStream(imgFileDiag.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                    uiBtnDesign.ImageOptions.Image = Image.FromStream(fs)
+                    Using img As Image = Image.FromStream(fs)
+                        uiBtnDesign.ImageOptions.Image = New Bitmap(img)
+                    End Using
                 End Using
             End If
         Catch ex As Exception
