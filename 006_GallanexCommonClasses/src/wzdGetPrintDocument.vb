@@ -218,7 +218,7 @@ Partial Public Class wzdGetPrintDocument
             Me.lstTemplates.SelectedIndex = -1
 
             For Each itm As DevExpress.XtraEditors.Controls.ImageListBoxItem In Me.lstTemplates.Items
-                If itm.Value = Me.ButtonPrint.TemplateNameAndPath Then
+                If itm.Value = IO.Path.GetFileName(Me.ButtonPrint.TemplateNameAndPath) Then
                     Me.lstTemplates.SelectedItem = itm
                     Exit For
                 End If
@@ -386,11 +386,19 @@ Partial Public Class wzdGetPrintDocument
                 ButtonPrint.TemplateNameAndPath = "Print ..."
             Else
                 Dim sTemplateFullPath As String = String.Empty
-                ' The stored path is the shared preference folder with the workgroup prefix
+                ' The stored path is the folder the list was read from with the workgroup prefix
                 ' removed, plus the file name. For example, folder "C:\WG\Gallanex\T\" with
                 ' workgroup "C:\WG" gives "\GALLANEX\T\Letter.doc". The folder part comes out upper
                 ' case, because ToUpper is used to make the Replace case-insensitive.
-                sTemplateFullPath = PreferencesEntity.PreferenceFolderShared.ToUpper.Replace(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString().ToUpper, "")
+                Dim sListFolder As String
+                If CboType.SelectedIndex = 1 Then
+                    sListFolder = String.Concat(HostFramework.SupplementalFileManager.Workgroup.Path.ToString(), "\Gallanex\ReportsX\")
+                ElseIf Me.Preferences.SharedPreferences Then
+                    sListFolder = PreferencesEntity.PreferenceFolderShared
+                Else
+                    sListFolder = Me.Preferences(Me.Entityname)
+                End If
+                sTemplateFullPath = sListFolder.ToUpper.Replace(Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString().ToUpper, "")
                 sTemplateFullPath += CType(Me.lstTemplates.SelectedItem, DevExpress.XtraEditors.Controls.ImageListBoxItem).Value
                 ButtonPrint.TemplateNameAndPath = sTemplateFullPath
             End If
@@ -418,9 +426,11 @@ Partial Public Class wzdGetPrintDocument
             dlgImage.InitialDirectory = sFolder
             dlgImage.Title = "Impact Suite"
             If dlgImage.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                myStream = New IO.FileStream(dlgImage.FileName, IO.FileMode.Open)
+                myStream = New IO.FileStream(dlgImage.FileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Using myStream
-                    uiBtnDesign.ImageOptions.Image = System.Drawing.Image.FromStream(myStream)
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(myStream)
+                        uiBtnDesign.ImageOptions.Image = New System.Drawing.Bitmap(img)
+                    End Using
                 End Using
             End If
         Catch ex As Exception
