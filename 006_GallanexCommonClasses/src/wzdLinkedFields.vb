@@ -257,6 +257,8 @@ Public Class wzdLinkedFields
     Private Sub lstCustomTables_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstCustomTables.SelectedIndexChanged
         ' The old mapping belonged to the previous lookup table, so it is dropped before the grid
         ' is rebuilt.
+        ' Selecting the table that is already current keeps its mapping.
+        If String.Equals(lstCustomTables.SelectedItem.ToString, EntityLookupName, StringComparison.OrdinalIgnoreCase) Then Exit Sub
         FieldList = ""
         EntityLookupName = lstCustomTables.SelectedItem.ToString.ToUpper
         PopulateGrid()
