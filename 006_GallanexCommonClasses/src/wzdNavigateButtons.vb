@@ -99,7 +99,9 @@ Public Class wzdNavigateButtons
 
             If ofd.ShowDialog() = DialogResult.OK Then
                 Using fs As New FileStream(ofd.FileName, FileMode.Open, FileAccess.Read)
-                    Me.uiBtnDesign.ImageOptions.Image = Image.FromStream(fs)
+                    Using img As Image = Image.FromStream(fs)
+                        Me.uiBtnDesign.ImageOptions.Image = New Bitmap(img)
+                    End Using
                     ' The chosen image goes onto the button at once, not when OK is pressed.
                     ButtonNavigationGallanex.Image = Me.uiBtnDesign.ImageOptions.Image
                 End Using
@@ -111,6 +113,7 @@ Public Class wzdNavigateButtons
 
     Private Sub IButton1_Click(sender As Object, e As EventArgs) Handles btnImageRemove.Click
         Me.uiBtnDesign.ImageOptions.Image = Nothing
+        ButtonNavigationGallanex.Image = Nothing
     End Sub
 
     Private Sub cboViewName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboViewName.SelectedIndexChanged
