@@ -57,9 +57,11 @@ Public Class wzdPanelControl
 
             edtBackColor.Color = panel.BackGroundColor
             edtBorderColor.Color = panel.BorderColor
-            ' The NumericUpDown keeps its default range of 0 to 100. A BorderSize or
-            ' CornerDiameter outside that range throws here, and the rest of PopulateUI is
-            ' skipped.
+            ' The NumericUpDown keeps its default range of 0 to 100, and its maximum is raised to
+            ' a larger BorderSize or CornerDiameter. A value below 0 throws here, and the rest of
+            ' PopulateUI is skipped.
+            numBorderWidth.Maximum = System.Math.Max(numBorderWidth.Maximum, Convert.ToDecimal(panel.BorderSize))
+            numCornerDiameter.Maximum = System.Math.Max(numCornerDiameter.Maximum, Convert.ToDecimal(panel.CornerDiameter))
             numBorderWidth.Value = Convert.ToDecimal(panel.BorderSize)
             numCornerDiameter.Value = Convert.ToDecimal(panel.CornerDiameter)
 
@@ -177,12 +179,13 @@ Public Class wzdPanelControl
     ''' </summary>
     Private Sub btnFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFontHeader.Click
         Try
-            Dim fondialog As New FontDialog
-            fondialog.ShowColor = True
-            fondialog.Font = PanelGallanex1.HeaderFont
-            If fondialog.ShowDialog() = DialogResult.OK Then
-                PanelGallanex1.HeaderFont = fondialog.Font
-            End If
+            Using fondialog As New FontDialog
+                fondialog.ShowColor = True
+                fondialog.Font = PanelGallanex1.HeaderFont
+                If fondialog.ShowDialog() = DialogResult.OK Then
+                    PanelGallanex1.HeaderFont = fondialog.Font
+                End If
+            End Using
             btnFontHeader.Text = PanelGallanex1.HeaderFont.Name & ", " & PanelGallanex1.HeaderFont.Size.ToString
         Catch ex As Exception
             Throw (ex)
@@ -268,12 +271,13 @@ Public Class wzdPanelControl
 
     Private Sub btnFontFooter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFontFooter.Click
         Try
-            Dim fondialog As New FontDialog
-            fondialog.ShowColor = True
-            fondialog.Font = PanelGallanex1.FooterFont
-            If fondialog.ShowDialog() = DialogResult.OK Then
-                PanelGallanex1.FooterFont = fondialog.Font
-            End If
+            Using fondialog As New FontDialog
+                fondialog.ShowColor = True
+                fondialog.Font = PanelGallanex1.FooterFont
+                If fondialog.ShowDialog() = DialogResult.OK Then
+                    PanelGallanex1.FooterFont = fondialog.Font
+                End If
+            End Using
             btnFontFooter.Text = PanelGallanex1.FooterFont.Name & ", " & PanelGallanex1.FooterFont.Size.ToString
         Catch ex As Exception
             Throw (ex)
