@@ -169,6 +169,7 @@ Public Class wzdPictureBox
             End If
             PictureGallanex1.Image = picturebox.Image
             PictureGallanex1.SizeMode = picturebox.SizeMode
+            PictureGallanex1.Dock = picturebox.Dock
 
             ' Only the current dock's button is highlighted. ControlLight marks the selected one.
             Select Case picturebox.Dock
