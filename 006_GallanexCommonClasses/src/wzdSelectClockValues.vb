@@ -39,12 +39,14 @@ Public Class wzdSelectClockValues
     End Property
     Public ReadOnly Property GetColumnName() As String
         Get
+            If lstFields.SelectedItem Is Nothing Then Return ""
             Return lstFields.SelectedItem.Value.ToString
         End Get
     End Property
 
     Public ReadOnly Property GetActField() As String
         Get
+            If lstFields.SelectedItem Is Nothing Then Return ""
             Return lstFields.SelectedItem.ToString
         End Get
     End Property
@@ -116,7 +118,7 @@ Public Class wzdSelectClockValues
             Dim bInstalled As Boolean = False
             ' if the geocoding fields are not installed show the warning.
             bInstalled = ACTData.IsGeocodingFieldsInstalledContact(hostFramework, False)
-            bInstalled = ACTData.IsGeocodingFieldsInstalledCompany(hostFramework, False)
+            bInstalled = bInstalled And ACTData.IsGeocodingFieldsInstalledCompany(hostFramework, False)
             lblGeoCodeheader.Visible = Not bInstalled
             lblGeoCodeheader2.Visible = Not bInstalled
 
