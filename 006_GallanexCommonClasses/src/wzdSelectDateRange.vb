@@ -202,10 +202,10 @@ Public Class wzdSelectDateRange
                     Exit For
                 End If
             Next
-            ' Duration uses the same index-1 default, so with a single duration field nothing is
-            ' preselected and GetFieldDuration returns "". OK does not check this value.
-            If cboDuration.SelectedIndex = -1 And cboDuration.Items.Count > 1 Then
-                cboDuration.SelectedIndex = 1
+            ' Duration defaults to its first item, so a duration is preselected whenever one
+            ' exists. OK does not check this value.
+            If cboDuration.SelectedIndex = -1 And cboDuration.Items.Count > 0 Then
+                cboDuration.SelectedIndex = 0
             End If
         Catch ex As Exception
             ' Errors are shown but not rethrown, so the dialog still opens with whatever was
