@@ -33,7 +33,7 @@ Public Class wzdSelectMathFunction
         Me.HostFramework = HostFramework
         Me.Entityname = Entityname
         Me.Filename = Filename
-        Me.ButtonOK.Enabled = True
+        Me.ButtonOK.Enabled = False
         PopulateMathFunctions()
         ' A caption of "_blank" means the button has no text, so the box starts empty.
         Me.txtButtonText.Text = IIf(btn.Text = "_blank", "", btn.Text)
@@ -60,14 +60,14 @@ Public Class wzdSelectMathFunction
             Me.Preferences.CurrentDatabaseName = LocalDatabase
             Me.dsMathFunctions = Me.Preferences.GetMathFunctionsDataSet(Entityname)
 
-            ' Names come from the first table's "Name" column. Any failure here is swallowed,
+            ' Names come from the first table's "Name" column. Any failure here is logged,
             ' leaving the list empty or partly filled.
             For Each r As DataRow In Me.dsMathFunctions.Tables(0).Rows
                 Me.lstMathFunctions.Items.Add(r("Name"))
             Next
 
         Catch ex As Exception
-
+            LogError.Write(ex, "PopulateMathFunctions")
         End Try
     End Sub
 
@@ -77,7 +77,7 @@ Public Class wzdSelectMathFunction
 
     End Sub
 
-    Private Sub txtButtonName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtButtonName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtButtonText.TextChanged
 
         UpdateOK()
 
