@@ -121,8 +121,10 @@ Public Class wzdSelectTable
             lDlg.Title = "Impact Suite"
 
             If lDlg.ShowDialog() = DialogResult.OK Then
-                Using lFileStream = New System.IO.FileStream(lDlg.FileName, System.IO.FileMode.Open)
-                    uiBtnDesign.ImageOptions.Image = System.Drawing.Image.FromStream(lFileStream)
+                Using lFileStream = New System.IO.FileStream(lDlg.FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                    Using lImage = System.Drawing.Image.FromStream(lFileStream)
+                        uiBtnDesign.ImageOptions.Image = New System.Drawing.Bitmap(lImage)
+                    End Using
                 End Using
             End If
 
