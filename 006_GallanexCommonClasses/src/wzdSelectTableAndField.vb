@@ -44,6 +44,7 @@ Public Class wzdSelectTableAndField : Inherits Gallanex.Common.Classes.CustomCon
         Me.Entityname = Entityname
         PopulateGridExList()
         PopulateFieldTypes()
+        cboFieldTypes.SelectedIndex = 0
 
         Select Case DefautlACTFieldType
             Case "AnnualEvent"
@@ -88,7 +89,6 @@ Public Class wzdSelectTableAndField : Inherits Gallanex.Common.Classes.CustomCon
                 Me.cboFieldTypes.SelectedItem = Act.Framework.Database.FieldDataType.Character
         End Select
         RefreshList()
-        cboFieldTypes.SelectedIndex = 0
     End Sub
 #End Region
 
@@ -144,7 +144,9 @@ Public Class wzdSelectTableAndField : Inherits Gallanex.Common.Classes.CustomCon
                 Dim sIcon As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\Toolkit\" & Me.Entityname & ".jpg"
                 If IO.File.Exists(sIcon) = True Then
                     Using stream As New System.IO.FileStream(sIcon, IO.FileMode.Open)
-                        oBitmap = System.Drawing.Image.FromStream(stream)
+                        Using oImage As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                            oBitmap = New Bitmap(oImage)
+                        End Using
                     End Using
                     oDR.Item("Icon") = Images.ConvertBitmaptoIcon(oBitmap)
                 End If
