@@ -37,7 +37,7 @@ Partial Class wzdSelectWebBrowser
         Me.txtWebAddress.BackGroundColor = System.Drawing.Color.White
         Me.txtWebAddress.BorderColor = System.Drawing.Color.DarkGray
         Me.txtWebAddress.BorderSize = 1
-        Me.txtWebAddress.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.txtWebAddress.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txtWebAddress.CornerDiameter = 4
         Me.txtWebAddress.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Character
         Me.txtWebAddress.DateValue = New Date(CType(0, Long))
