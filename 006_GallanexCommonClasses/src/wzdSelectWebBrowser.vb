@@ -56,16 +56,17 @@ Public Class wzdSelectWebBrowser
 
     Private Sub btnInsertField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertField.Click
         Try
-            ' The picker always offers contact fields, whatever table this dialog was opened for.
-            Dim dlg As New wzdSelectField(ActApplication.Instance, Me.HostFramework, ACTData.ACTTableName.TBL_CONTACT)
-            Dim result As DialogResult = dlg.ShowDialog(ActApplication.Instance)
-            If result = Windows.Forms.DialogResult.OK Then
-                ' A space separates the placeholder from existing text, so "A" becomes "A
-                ' <<Name>>"; an empty box gets just "<<Name>>".
-                Me.txtWebAddress.Text = Me.txtWebAddress.Text +
-                                        IIf(Me.txtWebAddress.Text = String.Empty, "", " ") +
-                                        "<<" + dlg.GetFieldName + ">>"
-            End If
+            ' The picker offers fields of the table this dialog was opened for.
+            Using dlg As New wzdSelectField(ActApplication.Instance, Me.HostFramework, Me.TableName)
+                Dim result As DialogResult = dlg.ShowDialog(ActApplication.Instance)
+                If result = Windows.Forms.DialogResult.OK Then
+                    ' A space separates the placeholder from existing text, so "A" becomes "A
+                    ' <<Name>>"; an empty box gets just "<<Name>>".
+                    Me.txtWebAddress.Text = Me.txtWebAddress.Text +
+                                            IIf(Me.txtWebAddress.Text = String.Empty, "", " ") +
+                                            "<<" + dlg.GetFieldName + ">>"
+                End If
+            End Using
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show("btnInsertField_Click:" & ex.Message)
         End Try
