@@ -351,24 +351,28 @@ Public Class wzdTabControl
             ' The dialog starts in the plugin icon folder under the application directory.
             Dim StartupPath As String = Application.StartupPath & "\Plugins\Gallanex Computing\CustomViewIcons\"
 
-            Dim dlgFont As New OpenFileDialog
-            dlgFont.Filter = "Image Files(*.BMP;*.JPG;*.GIF;*.PNG)|*.BMP;*.JPG;*.GIF;*.PNG"
-            dlgFont.InitialDirectory = StartupPath
-            dlgFont.Title = "Impact"
+            Using dlgFont As New OpenFileDialog
+                dlgFont.Filter = "Image Files(*.BMP;*.JPG;*.GIF;*.PNG)|*.BMP;*.JPG;*.GIF;*.PNG"
+                dlgFont.InitialDirectory = StartupPath
+                dlgFont.Title = "Impact"
 
-            Select Case dlgFont.ShowDialog
-                Case Windows.Forms.DialogResult.OK
-                    ' Each FromFile call gives its own Image, one for the preview and one for
-                    ' the page. GDI+ keeps the file open for the life of each image. Cancel
-                    ' leaves both unchanged.
-                    btnImageChange.Image = Image.FromFile(dlgFont.FileName)
-                    TabControl1.SelectedTabPage.ImageOptions.Image = Image.FromFile(dlgFont.FileName)
-                Case Else
+                Select Case dlgFont.ShowDialog
+                    Case Windows.Forms.DialogResult.OK
+                        ' The file is loaded once and copied into a Bitmap, so the file is
+                        ' released at once. The preview and the page share that copy. Cancel
+                        ' leaves both unchanged.
+                        Using loaded As Image = Image.FromFile(dlgFont.FileName)
+                            Dim pageImage As Image = New Bitmap(loaded)
+                            btnImageChange.Image = pageImage
+                            TabControl1.SelectedTabPage.ImageOptions.Image = pageImage
+                        End Using
+                    Case Else
 
-            End Select
+                End Select
+            End Using
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "btnImageChange_Click")
         End Try
     End Sub
 
