@@ -56,7 +56,7 @@ Public Class wzdTabControlAct
         uiBtnHide.Enabled = False
         ' Only the exact string "TRUE" counts as on. The CheckedChanged handlers write "TRUE" or
         ' "FALSE".
-        If ImpactPreferences.GetValue(HostFramework.CurrentDatabase & "." & ACTData.ACTTableName.TBL_CONTACT.ToString & ".ImageSizeTab.Large") = "TRUE" Then
+        If ImpactPreferences.GetValue(HostFramework.CurrentDatabase & "." & Me.hostTableName.ToString & ".ImageSizeTab.Large") = "TRUE" Then
             chkLarge.Checked = True
         End If
 
@@ -132,8 +132,8 @@ Public Class wzdTabControlAct
                 uiBtnMoveDown.Enabled = False
                 uiBtnMoveUp.Enabled = False
             Else
-                uiBtnMoveDown.Enabled = True
-                uiBtnMoveUp.Enabled = True
+                uiBtnMoveDown.Enabled = lbVisible.SelectedIndex <> -1 AndAlso lbVisible.SelectedIndex + 1 < lbVisible.Items.Count
+                uiBtnMoveUp.Enabled = lbVisible.SelectedIndex > 0
                 ' Built-in and Custom_ tabs can be hidden but not deleted or renamed. Any other
                 ' tab, including webContextTab and tabs added through Add Tab, can be deleted or
                 ' renamed but not hidden.
@@ -228,19 +228,19 @@ Public Class wzdTabControlAct
             Dim tabName As String = tcVisible.SelectedTab.Name
             Dim DeleteArray As New ArrayList
             Dim controlCount = 0
-            ' Names are collected first because removing controls while enumerating the same
+            ' Controls are collected first because removing controls while enumerating the same
             ' Controls collection would change it mid-loop.
             For Each ctr As Control In tcVisible.SelectedTab.Controls
-                DeleteArray.Add(ctr.Name)
+                DeleteArray.Add(ctr)
                 controlCount += 1
             Next
             'delete all controls on the tab
             For i As Integer = 0 To DeleteArray.Count - 1
-                If tcVisible.SelectedTab.Controls.Find(DeleteArray(i), True).Length > 0 Then
-                    tcVisible.SelectedTab.Controls.RemoveByKey(DeleteArray(i))
-                End If
+                Dim ctrDelete As Control = DirectCast(DeleteArray(i), Control)
+                tcVisible.SelectedTab.Controls.Remove(ctrDelete)
+                ctrDelete.Dispose()
             Next
-            ' RemoveByKey only removes direct children, while Find also searches nested ones.
+            ' Each direct child is removed and disposed, which also disposes its nested controls.
             ' Anything still left here stops the hide, and the tab stays visible.
             If tcVisible.SelectedTab.Controls.Count <> 0 Then
                 MessageBox.Show("Could not delete at this time. Controls still exist.", "Impact")
@@ -545,7 +545,7 @@ Public Class wzdTabControlAct
     End Sub
 
     Private Sub chkLarge_CheckedChanged(sender As Object, e As EventArgs) Handles chkLarge.CheckedChanged
-        ' This key uses hostTableName, while the constructor reads the key built from TBL_CONTACT.
+        ' This key uses hostTableName, the same key the constructor reads.
         ImpactPreferences.SetValue(HostFramework.CurrentDatabase & "." & Me.hostTableName.ToString & ".ImageSizeTab.Large", chkLarge.Checked.ToString.ToUpper)
     End Sub
 
