@@ -141,12 +141,10 @@ Public Class wzdTabControlActImages
 
             If (fd.ShowDialog() = DialogResult.OK) Then
                 Try
-                    ' File.Copy without overwrite throws when the target exists, so the old image
-                    ' is removed first.
-                    If (File.Exists(viewJpgFileNameandPath)) Then
-                        File.Delete(viewJpgFileNameandPath)
+                    ' The old image is overwritten in place; picking the current file keeps it as is.
+                    If Not String.Equals(Path.GetFullPath(fd.FileName), Path.GetFullPath(viewJpgFileNameandPath), StringComparison.OrdinalIgnoreCase) Then
+                        File.Copy(fd.FileName, viewJpgFileNameandPath, True)
                     End If
-                    File.Copy(fd.FileName, viewJpgFileNameandPath)
 
                     UpdateImage()
                 Catch ex As Exception
@@ -188,13 +186,12 @@ Public Class wzdTabControlActImages
 
                 End Select
                 If (File.Exists(viewJpgFileNameandPath)) Then
-                    Using fsImage As New FileStream(viewJpgFileNameandPath, FileMode.Open)
-                        btnImage.Image = System.Drawing.Image.FromStream(fsImage)
-                    End Using
+                    Dim imageBytes As Byte() = File.ReadAllBytes(viewJpgFileNameandPath)
+                    btnImage.Image = System.Drawing.Image.FromStream(New MemoryStream(imageBytes))
                 End If
 
             Catch ex As Exception
-
+                Call LogError.Write(ex, "frmEntityDescriptorInterfaceOptions:updateImage")
             End Try
 
         Catch ex As Exception
