@@ -334,9 +334,10 @@ Public Class wzdTabControl
             ' An empty page is removed without asking. A page with controls needs a Yes.
             If TabControl1.SelectedTabPage.Controls.Count = 0 Then
                 ' Selection moves to the page before the removed one. When the first page is
-                ' removed, j is -1.
+                ' removed, the new first page is selected.
                 Dim j As Integer = TabControl1.SelectedTabPageIndex - 1
                 TabControl1.TabPages.Remove(TabControl1.SelectedTabPage)
+                If j < 0 AndAlso TabControl1.TabPages.Count > 0 Then j = 0
                 TabControl1.SelectedTabPageIndex = j
             Else
                 If MessageBox.Show("Are you sure you want to remove the tab page:  " & TabControl1.SelectedTabPage.Text & " and all the controls on it?", "Impact", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then

@@ -325,6 +325,7 @@ Public Class wzdTabControlV11
             If Me.TabControl1.SelectedTab.Controls.Count = 0 Then
                 Dim i As Integer = Me.TabControl1.SelectedIndex - 1
                 Me.TabControl1.TabPages.Remove(Me.TabControl1.SelectedTab)
+                If i < 0 AndAlso Me.TabControl1.TabPages.Count > 0 Then i = 0
                 Me.TabControl1.SelectedIndex = i
             Else
                 If MessageBox.Show("Are you sure you want to remove the tab page:  " & Me.TabControl1.SelectedTab.Text & " and all the controls on it?", _
