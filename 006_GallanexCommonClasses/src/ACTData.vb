@@ -297,7 +297,9 @@ Public Class ACTData
                 Case ACTTableName.Company, ACTTableName.Companies, ACTTableName.ACTCompany : Return "TBL_COMPANY"
                 Case ACTTableName.Group, ACTTableName.Groups : Return "TBL_GROUP"
                 Case ACTTableName.Opportunity, ACTTableName.Opportunities : Return "TBL_OPPORTUNITY"
-                ' NONE, the link tables, the lists and TBL_CUSTOMPARENT all get the same text
+                ' NONE and the contact-to-contact table have no table name of their own.
+                Case ACTTableName.NONE, ACTTableName.TBL_CONTACT_CONTACT : Return String.Empty
+                ' The other link tables, the lists and TBL_CUSTOMPARENT all get the same text
                 ' as TBL_ACTIVITY, trailing space included.
                 Case Else : Return "ACTIVITY "
             End Select

@@ -92,7 +92,7 @@ Public Class ACTData
                     Return "TBL_CUSTOM"
                 ' NONE and TBL_CONTACT_CONTACT have no case of their own and end here.
                 Case Else
-                    Return "ACTIVITY "
+                    Return String.Empty
             End Select
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsParentChild:GetTableName")

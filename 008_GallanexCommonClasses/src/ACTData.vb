@@ -113,6 +113,8 @@ Public Class ACTData
                   Case ACTTableName.TBL_PRODUCTS
 
                       Return ("TBL_PRODUCTS")
+                  Case ACTTableName.NONE, ACTTableName.TBL_CONTACT_CONTACT
+                      Return String.Empty
                   Case Else
                       Return ("ACTIVITY ")
               End Select

@@ -56,8 +56,8 @@ Public Class ACTData
     Public Shared GALLANEX_EXTENDED_OPPORTUNITY As String = "TOOLKITEXTENDED_OPPOR"
 
     ''' <summary>
-    ''' Types without a case, including NONE, TBL_CONTACT_GROUPS and TBL_DOCUMENTS, fall back to the
-    ''' activity table name.
+    ''' NONE and TBL_CONTACT_CONTACT give an empty name. Other types without a case, such as
+    ''' TBL_CONTACT_GROUPS and TBL_DOCUMENTS, fall back to the activity table name.
     ''' </summary>
     Public Shared Function GetTableName(ByVal ACTDatabasesType As ACTTableName) As String
         Try
@@ -73,6 +73,7 @@ Public Class ACTData
                 Case ACTTableName.TBL_NOTE : Return "TBL_NOTE"
                 Case ACTTableName.TBL_OPPORTUNITY : Return "TBL_OPPORTUNITY"
                 Case ACTTableName.TBL_PRODUCTS : Return "TBL_PRODUCTS"
+                Case ACTTableName.NONE, ACTTableName.TBL_CONTACT_CONTACT : Return String.Empty
                 Case Else : Return "ACTIVITY "
             End Select
         Catch ex As Exception
@@ -87,7 +88,7 @@ Public Class ACTData
 
     ''' <summary>
     ''' Types without a case, including NONE, get the contacts display name, whereas GetTableName
-    ''' falls back to the activity name.
+    ''' falls back to the activity name (or an empty name for NONE and TBL_CONTACT_CONTACT).
     ''' </summary>
     Public Shared Function GetTableDisplayName(ByVal ACTDatabasesType As ACTTableName) As String
         Try

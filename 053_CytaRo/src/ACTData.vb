@@ -12,7 +12,8 @@ Public Class ACTData
     'Diffent Types of Records in ACT
     Public Enum ACTTableName
         ''' <summary>
-        ''' Only NONE and the values 11 to 15 have no case of their own in the name lookups below.
+        ''' Only NONE and the values 11 to 15 have no table of their own in the name lookups below;
+        ''' GetTableName gives NONE and 11 an empty name.
         ''' </summary>
         [NONE] = -1
         TBL_CONTACT = 0
@@ -55,8 +56,9 @@ Public Class ACTData
     End Enum
 
     ''' <summary>
-    ''' Any unlisted value, including NONE and 11 to 15, returns the same string as TBL_ACTIVITY.
-    ''' The final empty return is reached only if the Select throws.
+    ''' NONE and TBL_CONTACT_CONTACT (11) return an empty name; any other unlisted value, such as
+    ''' 12 to 15, returns the same string as TBL_ACTIVITY. The final empty return is otherwise
+    ''' reached only if the Select throws.
     ''' </summary>
     Shared Function GetTableName(ByVal ACTDatabasesType As ACTTableName) As String
 
@@ -85,6 +87,8 @@ Public Class ACTData
                     Return "TBL_OPPORTUNITY"
                 Case ACTTableName.TBL_PRODUCTS
                     Return "TBL_PRODUCTS"
+                Case ACTTableName.NONE, ACTTableName.TBL_CONTACT_CONTACT
+                    Return String.Empty
                 Case Else
                     Return "ACTIVITY "
             End Select
