@@ -565,18 +565,19 @@ Public Class ACTUIToolkit
             Case "Act.UI.IOpportunityView"
                 ' A new form is built on every call, so nothing typed in an earlier dialog carries
                 ' over to this one.
-                Dim MyframeExtendedSettings As New frmExtendedSettingsOLP
-                ' The preference key and current text are loaded before ShowDialog, because
-                ' ShowDialog does not return until the form has closed. Anything set after it
-                ' would never be shown to the user.
-                MyframeExtendedSettings.SetEntityName(sEntityPreference, sEntityText)
-                ' The DialogResult from ShowDialog is not read. The text returned below is
-                ' whatever the box holds when the form closes, whichever button or action closed
-                ' it.
-                MyframeExtendedSettings.ShowDialog()
-                ' A form shown with ShowDialog is hidden, not disposed, when it closes, so
-                ' txtEntityName can still be read after ShowDialog returns.
-                Return MyframeExtendedSettings.txtEntityName.Text
+                Using MyframeExtendedSettings As New frmExtendedSettingsOLP
+                    ' The preference key and current text are loaded before ShowDialog, because
+                    ' ShowDialog does not return until the form has closed. Anything set after it
+                    ' would never be shown to the user.
+                    MyframeExtendedSettings.SetEntityName(sEntityPreference, sEntityText)
+                    ' The DialogResult from ShowDialog is not read. The text returned below is
+                    ' whatever the box holds when the form closes, whichever button or action closed
+                    ' it.
+                    MyframeExtendedSettings.ShowDialog()
+                    ' A form shown with ShowDialog is hidden, not disposed, when it closes, so
+                    ' txtEntityName can still be read here, before End Using disposes it.
+                    Return MyframeExtendedSettings.txtEntityName.Text
+                End Using
             Case Else
                 Return ""
         End Select
