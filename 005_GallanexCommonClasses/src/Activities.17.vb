@@ -492,9 +492,9 @@ Partial Public Class Activities
 
       ElseIf FieldName.ToUpper.StartsWith(actvAlias) Then
         Try
-          ' The alias is everything after the first space. For example, "PROJECT Budget Code"
-          ' gives "Budget Code".
-          Dim fd As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(FieldName.IndexOf(" ") + 1), EntityManagerProject)
+          ' The alias is everything after the entity name prefix and its space. For example,
+          ' "PROJECT Budget Code" gives "Budget Code".
+          Dim fd As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(actvAlias.Length), EntityManagerProject)
           If fd IsNot Nothing Then
             Select Case fd.ACTFieldType
               Case FieldDataType.Image

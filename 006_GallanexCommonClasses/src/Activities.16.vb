@@ -535,10 +535,11 @@ Partial Public Class Activities
 
             ElseIf (FieldName.ToUpper.StartsWith(SubEntityApplicationName)) Then
                 Try
-                    ' The alias is everything after the first space. For example, "PROJECT Due
-                    ' Date" looks up "Due Date". Only the single ActivityProjectSubEntity is read,
-                    ' so the joined result below holds at most one value.
-                    Dim fld As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(FieldName.IndexOf(" ") + 1), EntityManagerProject)
+                    ' The alias is everything after the entity name prefix and its space. For
+                    ' example, "PROJECT Due Date" looks up "Due Date". Only the single
+                    ' ActivityProjectSubEntity is read, so the joined result below holds at most
+                    ' one value.
+                    Dim fld As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(SubEntityApplicationName.Length), EntityManagerProject)
                     If Not (fld Is Nothing) Then
                         Select Case fld.ACTFieldType
                             Case Database.FieldDataType.ObjectList

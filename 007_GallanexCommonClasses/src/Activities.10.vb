@@ -199,8 +199,7 @@ Partial Public Class Activities
                         ' On a timeless activity the list display times are blank, but
                         ' TimeAndDurationString and TimeString still format StartTime and
                         ' EndTime. "ACTIVITY StartTime" and "ACTIVITY EndTime" are matched
-                        ' only here. On a timed activity they reach neither Select and return
-                        ' String.Empty.
+                        ' in both Selects below.
                         If Activity.IsTimeless Then
                             Select Case FieldName
                                 Case "ACTIVITY OccurTime"
@@ -240,6 +239,10 @@ Partial Public Class Activities
                                     Return DateString.GetFormattedTime(Activity.ListDisplayOccurTime, HourFormat)
                                 Case "ACTIVITY ListDisplayOccurEndTime"
                                     Return DateString.GetFormattedTime(Activity.ListDisplayOccurEndTime, HourFormat)
+                                Case "ACTIVITY EndTime"
+                                    Return Activity.EndTime.ToString
+                                Case "ACTIVITY StartTime"
+                                    Return Activity.StartTime.ToString
                                 Case "ACTIVITY TimeAndDurationString"
                                     Dim Data(5) As String
                                     Data(0) = DateString.GetFormattedTime(Activity.StartTime.ToShortTimeString, HourFormat)
@@ -494,9 +497,8 @@ Partial Public Class Activities
                 Try
                     Dim EntityFieldDescriptor As CustomEntityFieldDescriptor
 
-                    ' The alias is everything after the first space. With a two-word entity
-                    ' name, the second word stays at the front of the alias.
-                    EntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(FieldName.IndexOf(" ") + 1), EntityManagerProject)
+                    ' The alias is everything after the entity name prefix and its space.
+                    EntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(ProjectOrProjectTaskName.Length), EntityManagerProject)
                     If EntityFieldDescriptor IsNot Nothing Then
 
 

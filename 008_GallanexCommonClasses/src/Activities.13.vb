@@ -391,10 +391,9 @@ Partial Public Class Activities
                 End Try
             ElseIf FieldName.ToUpper.StartsWith(ContactDesc) Then
                 Try
-                    ' The alias is everything after the first space, so "PROJECT Budget Code"
-                    ' looks up "Budget Code". An entity name that itself holds a space leaves part
-                    ' of the name in the alias.
-                    Dim BrokerField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(FieldName.IndexOf(" ") + 1), EntityManagerProject)
+                    ' The alias is everything after the entity name prefix and its space, so
+                    ' "PROJECT Budget Code" looks up "Budget Code".
+                    Dim BrokerField As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FieldName.Substring(ContactDesc.Length), EntityManagerProject)
                     If BrokerField IsNot Nothing Then
                         Select Case BrokerField.ACTFieldType
                             Case FieldDataType.Boolean
