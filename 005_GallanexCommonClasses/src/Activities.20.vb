@@ -156,7 +156,7 @@ Partial Public Class Activities
         ''' </summary>
         Public Shared Function ChangeActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityList As Act.Framework.Activities.ActivityList, ByVal sType As String) As System.Windows.Forms.DialogResult
             Try
-                Dim Dialog As New frmActivityChange(Nothing, HostFramework)
+                Using Dialog As New frmActivityChange(Nothing, HostFramework)
                 Dialog.SetPanelTitle("Change these " & ActivityList.Count.ToString() & " activities?")
 
                 Select Case sType
@@ -221,6 +221,7 @@ Partial Public Class Activities
                     Next
                     Return Dialog.DialogResult
                 End If
+                End Using
 
             Catch ex As Exception
                 Throw ex
@@ -241,7 +242,7 @@ Partial Public Class Activities
         Public Shared Sub RescheduleActivities(ByVal HostFramework As Act.Framework.ActFramework, _
                                         ByVal mGrid As Janus.Windows.GridEX.GridEX)
             Try
-                Dim dialogReschedule As New frmCalendar
+                Using dialogReschedule As New frmCalendar
                 dialogReschedule.SetLblText("Reschedule these " & mGrid.SelectedItems.Count.ToString() & " activities?")
                 dialogReschedule.SetbtnText("Reschedule")
 
@@ -280,6 +281,7 @@ Partial Public Class Activities
                     Next
 
                 End If
+                End Using
 
 
             Catch ex As Exception
@@ -292,7 +294,7 @@ Partial Public Class Activities
         Public Shared Sub RescheduleActivities(ByVal HostFramework As Act.Framework.ActFramework, _
                                         ByVal ActivityList As Act.Framework.Activities.ActivityList)
             Try
-                Dim dialogReschedule As New frmCalendar
+                Using dialogReschedule As New frmCalendar
                 dialogReschedule.SetLblText("Reschedule these " & ActivityList.Count.ToString() & " activities?")
                 dialogReschedule.SetbtnText("Reschedule")
 
@@ -320,6 +322,7 @@ Partial Public Class Activities
 
                     Next
                 End If
+                End Using
 
             Catch ex As Exception
                 Throw ex
@@ -434,7 +437,7 @@ Partial Public Class Activities
         ''' <param name="mGrid">The Grid.</param>
         Public Shared Sub ReassignActivity(ByVal HostFramework As Act.Framework.ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX)
             Try
-                Dim Dialog As New frmUsers
+                Using Dialog As New frmUsers
                 ' With no selection the method returns before any dialog is shown.
                 Select Case mGrid.SelectedItems.Count
                     Case 0 : Exit Sub
@@ -488,6 +491,7 @@ Partial Public Class Activities
                         RaiseEvent EventAfterReAssign(pActivity)
                     Next
                 End If
+                End Using
 
             Catch ex As Exception
                 Throw ex
@@ -505,7 +509,7 @@ Partial Public Class Activities
             Try
 
 
-                Dim Dialog As New frmUsers
+                Using Dialog As New frmUsers
                 Select Case ActivityList.Count
                     ' An empty list returns before any dialog is shown.
                     Case 0 : Exit Sub
@@ -539,6 +543,7 @@ Partial Public Class Activities
                         RaiseEvent EventAfterReAssign(pActivity)
                     Next
                 End If
+                End Using
 
 
             Catch ex As Exception

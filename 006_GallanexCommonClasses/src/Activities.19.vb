@@ -124,7 +124,7 @@ Partial Public Class Activities
         Try
             ' The dialog's defaults come from the first activity in the list, and the changes are
             ' applied to all of them.
-            Dim frmChange As New frmActivityChange(HostApplication, HostFramework, ActivityList(0))
+            Using frmChange As New frmActivityChange(HostApplication, HostFramework, ActivityList(0))
 
             frmChange.SetPanelTitle("Change these " & ActivityList.Count().ToString & " activities?")
 
@@ -200,6 +200,7 @@ Partial Public Class Activities
                 Next
                 Return frmChange.DialogResult
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -215,7 +216,7 @@ Partial Public Class Activities
     ''' </summary>
     Public Shared Sub RescheduleActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX)
         Try
-            Dim objCalendar As New frmCalendar
+            Using objCalendar As New frmCalendar
 
             objCalendar.SetLblText("Reschedule these " & mGrid.SelectedItems.Count().ToString & " activities?")
             objCalendar.SetbtnText("Reschedule")
@@ -241,6 +242,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReschedule(objActivity(0))
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -248,7 +250,7 @@ Partial Public Class Activities
 
     Public Shared Sub RescheduleActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityList As Act.Framework.Activities.ActivityList)
         Try
-            Dim objCalendar As New frmCalendar
+            Using objCalendar As New frmCalendar
 
             objCalendar.SetLblText("Reschedule these " & ActivityList.Count().ToString & " activities?")
             objCalendar.SetbtnText("Reschedule")
@@ -266,6 +268,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReschedule(objActivity)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -339,7 +342,7 @@ Partial Public Class Activities
     Public Shared Sub ReassignActivity(ByVal HostFramework As Act.Framework.ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX)
         Try
 
-            Dim frmUsers As New frmUsers
+            Using frmUsers As New frmUsers
             ' With nothing selected the method returns before the user list is shown.
             Select Case mGrid.SelectedItems.Count()
                 Case 0
@@ -390,6 +393,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReAssign(objActivity)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -398,7 +402,7 @@ Partial Public Class Activities
     Public Shared Sub ReassignActivity(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityList As Act.Framework.Activities.ActivityList)
         Try
 
-            Dim frmUsers As New frmUsers
+            Using frmUsers As New frmUsers
 
             Select Case ActivityList.Count()
                 Case 0
@@ -431,6 +435,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReAssign(objActivity)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

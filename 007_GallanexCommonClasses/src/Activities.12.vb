@@ -89,7 +89,7 @@ Partial Public Class Activities
 
     Public Shared Function ChangeActivities(ByVal HostFramework As ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal sType As String) As System.Windows.Forms.DialogResult
         Try
-            Dim frm As New frmActivityChange(Nothing, HostFramework)
+            Using frm As New frmActivityChange(Nothing, HostFramework)
             frm.SetPanelTitle("Change these " & mGrid.SelectedItems.Count.ToString & " activities?")
 
             ' Preselects one change option. An unrecognised sType leaves every option
@@ -122,6 +122,7 @@ Partial Public Class Activities
                         cActivityList = GetActivityListByGuid(HostFramework, item.GetRow.DataRow("ACTIVITY ActivityId"), Act.Framework.Activities.FirstInstanceRestriction.Only)
                     Catch ex As Exception
                         LogError.Write(ex, "ChangeActivities:cActivityList")
+                        Continue For
                     End Try
                     ' When no activity is found for the GUID, the row is skipped without any
                     ' message.
@@ -183,6 +184,7 @@ Partial Public Class Activities
                 ' DialogResult is None.
                 Return frm.DialogResult
             End If
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -191,7 +193,7 @@ Partial Public Class Activities
 
     Public Shared Sub RescheduleActivities(ByVal HostFramework As ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX)
         Try
-            Dim frm As New frmCalendar
+            Using frm As New frmCalendar
             frm.SetLblText("Reschedule these " & mGrid.SelectedItems.Count.ToString & " activities?")
             frm.SetbtnText("Reschedule")
 
@@ -227,6 +229,7 @@ Partial Public Class Activities
 
 
             End If
+            End Using
 
 
         Catch ex As Exception
@@ -237,7 +240,7 @@ Partial Public Class Activities
     Public Shared Sub ReassignActivity(ByVal HostFramework As ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX)
         Try
 
-            Dim frm As New frmUsers
+            Using frm As New frmUsers
 
             ' With nothing selected, the method returns before the user list is built or
             ' shown.
@@ -293,6 +296,7 @@ Partial Public Class Activities
                 Next
 
             End If
+            End Using
 
         Catch ex As Exception
             Throw ex

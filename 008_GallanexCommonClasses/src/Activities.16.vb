@@ -78,7 +78,7 @@ Partial Public Class Activities
 #Region "Legacy Code"
     Public Shared Function ChangeActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal mGrid As Janus.Windows.GridEX.GridEX, ByVal sType As String) As DialogResult
         Try
-            Dim frmChange As New frmActivityChange(Nothing, HostFramework)
+            Using frmChange As New frmActivityChange(Nothing, HostFramework)
             ' The count is taken from the selection before any lookup, so it includes rows that
             ' may later be skipped.
             frmChange.SetPanelTitle("Change these " & mGrid.SelectedItems.Count.ToString & " activities?")
@@ -116,6 +116,7 @@ Partial Public Class Activities
                         ActivityList = GetActivityListByGuid(HostFramework, CType(gCurRow.GetRow.DataRow.Item("ACTIVITY ActivityId"), Guid), CType(1, Act.Framework.Activities.FirstInstanceRestriction))
                     Catch Ex As Exception
                         LogError.Write(Ex, "ChangeActivities:cActivityList")
+                        Continue For
                     End Try
 
                     ' Rows whose Guid matches no activity are skipped, so fewer activities may be
@@ -166,6 +167,7 @@ Partial Public Class Activities
                 ' DialogResult.None, and no activity is touched.
                 Return frmChange.DialogResult
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -174,7 +176,7 @@ Partial Public Class Activities
 
     Public Shared Function ChangeActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityList As Act.Framework.Activities.ActivityList, ByVal sType As String) As DialogResult
         Try
-            Dim frmChange As New frmActivityChange(Nothing, HostFramework)
+            Using frmChange As New frmActivityChange(Nothing, HostFramework)
             frmChange.SetPanelTitle("Change these " & ActivityList.Count.ToString & " activities?")
 
             Select Case sType
@@ -233,6 +235,7 @@ Partial Public Class Activities
                 Next
                 Return frmChange.DialogResult
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -242,7 +245,7 @@ Partial Public Class Activities
         Try
             ' The dialog's label and button text are set before it is shown. Nothing changes
             ' unless it returns OK.
-            Dim frmBG As New frmCalendar
+            Using frmBG As New frmCalendar
             Dim ActivityList As Act.Framework.Activities.ActivityList
             frmBG.SetLblText("Reschedule these " & mGrid.SelectedItems.Count.ToString & " activities?")
             frmBG.SetbtnText("Reschedule")
@@ -268,6 +271,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReschedule(ActivityList(0))
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -275,7 +279,7 @@ Partial Public Class Activities
 
     Public Shared Sub RescheduleActivities(ByVal HostFramework As Act.Framework.ActFramework, ByVal ActivityList As Act.Framework.Activities.ActivityList)
         Try
-            Dim frmBG As New frmCalendar
+            Using frmBG As New frmCalendar
             frmBG.SetLblText("Reschedule these " & ActivityList.Count.ToString & " activities?")
             frmBG.SetbtnText("Reschedule")
 
@@ -294,6 +298,7 @@ Partial Public Class Activities
                     RaiseEvent EventAfterReschedule(o)
                 Next
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

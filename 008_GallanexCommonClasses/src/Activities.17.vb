@@ -147,7 +147,7 @@ Partial Public Class Activities
     Public Shared Sub ReassignActivity(ByVal HostFramework As Act.Framework.ActFramework, _
                                             ByVal mGrid As Janus.Windows.GridEX.GridEX)
 
-        Dim frmUser As frmUsers
+        Dim frmUser As frmUsers = Nothing
         Dim User As Act.Framework.Users.User
         Dim ActivitiesArray() As Act.Framework.Activities.Activity
         Dim NewGrantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor
@@ -230,6 +230,8 @@ Partial Public Class Activities
         Catch ex As Exception
             ' Exceptions reach the caller. Activities already reassigned stay saved.
             Throw ex
+        Finally
+            If frmUser IsNot Nothing Then frmUser.Dispose()
         End Try
 
     End Sub
@@ -237,7 +239,7 @@ Partial Public Class Activities
     Public Shared Sub ReassignActivity(ByVal HostFramework As Act.Framework.ActFramework, _
                                             ByVal ActivityList As Act.Framework.Activities.ActivityList)
 
-        Dim frmUser As frmUsers
+        Dim frmUser As frmUsers = Nothing
         Dim User As Act.Framework.Users.User
         Dim NewGrantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor
         Dim ReassignedToGuid As Guid
@@ -291,6 +293,8 @@ Partial Public Class Activities
             End If
         Catch ex As Exception
             Throw ex
+        Finally
+            If frmUser IsNot Nothing Then frmUser.Dispose()
         End Try
 
     End Sub
