@@ -122,6 +122,7 @@ Partial Public Class Activities
 
                     If dlgDeleteRecurringDialog.ShowDialog = DialogResult.Cancel Then
                         bBooleanToReturn = False
+                        dlgDeleteRecurringDialog.Dispose()
 
                         Return bBooleanToReturn
                     End If

@@ -575,7 +575,10 @@ Partial Public Class Activities
                 ' bDeleteAll at True.
                 If cActivity.RecurSpec.Period <> ActivityRecurPeriod.None Then
                     With New Act.UI.DeleteConfirmationDialogRecurring
-                        If .ShowDialog = Windows.Forms.DialogResult.Cancel Then Return False
+                        If .ShowDialog = Windows.Forms.DialogResult.Cancel Then
+                            .Dispose()
+                            Return False
+                        End If
                         bDeleteAll = .AllOccurrences
                         .Dispose()
                     End With
