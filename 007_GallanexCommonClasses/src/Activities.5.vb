@@ -154,7 +154,7 @@ Partial Public Class Activities
                                 cContactCustom = GetCurrentContact(HostFramework, cContact.Key.ToString, False)
                                 'CUSTOM SELECTION
 
-                                Select Case col2.DataMember.ToUpper
+                                Select Case col2.DataMember.Substring("FLD_CUSTOM ".Length).ToUpper
                                     Case "GROUPS"
                                         For Each cGroup In HostFramework.Groups.GetGroupsByStaticContact(cContactCustom, Nothing)
                                             sFieldValue = sFieldValue + IIf(sFieldValue = String.Empty, "", ",") + cGroup.Name

@@ -134,7 +134,7 @@ Partial Public Class Activities
                         For Each cActivityContact As Act.Framework.Activities.ActivityContact In cActivity.ActivityContacts
                             If cGridExColumn1.DataMember.ToString.StartsWith("FLD_CUSTOM ") Then
                                 Dim cContact As Contact = Activities.GetCurrentContact(HostApplication, HostFramework, cActivityContact.Key.ToString, False)
-                                Select Case cGridExColumn1.DataMember.ToUpper
+                                Select Case cGridExColumn1.DataMember.Substring("FLD_CUSTOM ".Length).ToUpper
                                     Case "GROUPS"
                                         For Each cGroup As Group In HostFramework.Groups.GetGroupsByStaticContact(cContact, Nothing)
                                             sCustomValueToWrite &= IIf(sCustomValueToWrite = String.Empty, "", ",") & cGroup.Name

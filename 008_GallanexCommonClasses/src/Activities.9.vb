@@ -188,7 +188,7 @@ Partial Public Class Activities
                             If cColumn.DataMember.ToString.StartsWith("FLD_CUSTOM ") = True Then
                                 Dim cContact As Contact = GetCurrentContact(HostApplication, HostFramework, cActContact.Key.ToString(), False)
 
-                                Select Case cColumn.DataMember.ToUpper
+                                Select Case cColumn.DataMember.Substring("FLD_CUSTOM ".Length).ToUpper
                                     Case "GROUPS"
                                         For Each GroupContact As Group In HostFramework.Groups.GetGroupsByStaticContact(cContact, Nothing)
                                             sValue = sValue + IIf(sValue = String.Empty, "", ",") + GroupContact.Name
