@@ -674,7 +674,7 @@ Partial Public Class Activities
 
         Try
             Dim _bResult As Boolean = False
-            If Not drv("Type") Is Nothing Then
+            If Not drv("Type") Is Nothing AndAlso Not IsDBNull(drv("Type")) Then
                 ' Type is read as Object and IndexOf is late-bound, so the column must hold a
                 ' String. The marker counts wherever it appears in the text.
                 If drv("Type").IndexOf("EventDate:") <> -1 Then
@@ -697,7 +697,7 @@ Partial Public Class Activities
         Try
             Dim _Row As Janus.Windows.GridEX.GridEXRow = GridSelectedItem.GetRow
             Dim _bResult As Boolean = False
-            If Not _Row.DataRow.item("Type") Is Nothing Then
+            If Not _Row.DataRow.item("Type") Is Nothing AndAlso Not IsDBNull(_Row.DataRow.Item("Type")) Then
                 ' Same late-bound check as the DataRowView overload: the Type cell must hold a
                 ' String.
                 If _Row.DataRow.Item("Type").indexof("EventDate:") <> -1 Then

@@ -126,7 +126,7 @@ Partial Public Class Activities
 
             ' A row counts as an event date when its Type value contains "EventDate:"
             ' anywhere, not only at the start. Any other row is an ordinary activity.
-            If Not drv("Type") Is Nothing Then
+            If Not drv("Type") Is Nothing AndAlso Not IsDBNull(drv("Type")) Then
                 ' IndexOf is called late-bound on the column value, so it depends on the value
                 ' supporting IndexOf at run time.
                 If (drv("Type").indexof("EventDate:") <> -1) Then
@@ -154,7 +154,7 @@ Partial Public Class Activities
             ' used as in the DataRowView overload.
             Dim GridRow As GridEXRow = GridSelectedItem.GetRow()
 
-            If Not GridRow.DataRow.item("Type") Is Nothing Then
+            If Not GridRow.DataRow.item("Type") Is Nothing AndAlso Not IsDBNull(GridRow.DataRow.Item("Type")) Then
                 If (GridRow.DataRow.Item("Type").indexof("EventDate:") <> -1) Then
                     Return True
                 End If

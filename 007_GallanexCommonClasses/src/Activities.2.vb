@@ -275,10 +275,9 @@ Partial Public Class Activities
             Dim cDesc As ActivityFieldDescriptor
             Dim cSortCriteria As ActivitySortCriteria
             ' This range spans all stored dates, so the series filter alone decides what is
-            ' returned. 1753 is the lowest date SQL Server's datetime type accepts. Day and month
-            ' are both 1, so the text reads the same in month-first and day-first cultures.
-            Dim sStartDate As Date = Date.Parse("1/1/1753 12:00:00 AM")
-            Dim sEndDate As Date = Date.Parse("1/1/9999 11:59:59 PM")
+            ' returned. 1753 is the lowest date SQL Server's datetime type accepts.
+            Dim sStartDate As Date = New Date(1753, 1, 1, 0, 0, 0)
+            Dim sEndDate As Date = New Date(9999, 1, 1, 23, 59, 59)
 
             cDesc = New ActivityFieldDescriptor(ActivityField.SortDate)
             cSortCriteria = New ActivitySortCriteria(cDesc, System.ComponentModel.ListSortDirection.Ascending)
@@ -309,8 +308,8 @@ Partial Public Class Activities
         Try
             Dim cDesc As ActivityFieldDescriptor
             Dim cSortCriteria As ActivitySortCriteria
-            Dim sStartDate As Date = Date.Parse("1/1/1753 12:00:00 AM")
-            Dim sEndDate As Date = Date.Parse("1/1/9999 11:59:59 PM")
+            Dim sStartDate As Date = New Date(1753, 1, 1, 0, 0, 0)
+            Dim sEndDate As Date = New Date(9999, 1, 1, 23, 59, 59)
 
             cDesc = New ActivityFieldDescriptor(ActivityField.SortDate)
             cSortCriteria = New ActivitySortCriteria(cDesc, System.ComponentModel.ListSortDirection.Ascending)

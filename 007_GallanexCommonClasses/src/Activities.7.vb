@@ -334,10 +334,9 @@ Partial Public Class Activities
      ByVal ActivityID As Guid, _
      ByVal FirstOccuranceRestriction As Act.Framework.Activities.FirstInstanceRestriction) As Act.Framework.Activities.ActivityList
         ' This overload searches the widest date window, so the ID and cleared filters alone
-        ' decide the result. Day and month are both 1, so the text reads the same in month-first
-        ' and day-first cultures.
-        Dim dtS As DateTime = DateTime.Parse("1/1/1753 12:00:00 AM")
-        Dim dtE As DateTime = DateTime.Parse("1/1/9999 11:59:59 PM")
+        ' decide the result.
+        Dim dtS As DateTime = New DateTime(1753, 1, 1, 0, 0, 0)
+        Dim dtE As DateTime = New DateTime(9999, 1, 1, 23, 59, 59)
         Return GetActivityListByGuid(HostFramework, ActivityID, FirstOccuranceRestriction, dtS, dtE)
     End Function
 
@@ -391,8 +390,8 @@ Partial Public Class Activities
      ByVal ActivityID() As Guid, ByVal lShowCleared As Boolean) As Act.Framework.Activities.ActivityList
         Try
             ' The widest date window, so only the ID list and cleared flag limit the result.
-            Dim dtS As DateTime = DateTime.Parse("1/1/1753 12:00:00 AM")
-            Dim dtE As DateTime = DateTime.Parse("1/1/9999 11:59:59 PM")
+            Dim dtS As DateTime = New DateTime(1753, 1, 1, 0, 0, 0)
+            Dim dtE As DateTime = New DateTime(9999, 1, 1, 23, 59, 59)
 
             Dim aSort As Act.Framework.Activities.ActivityFieldDescriptor = _
               New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.Subject)
@@ -437,8 +436,8 @@ Partial Public Class Activities
      ByVal HostFramework As Act.Framework.ActFramework, _
      ByVal ActivityID() As Guid, ByVal lShowCleared As Boolean) As Act.Framework.Activities.Activity()
         Try
-            Dim dtS As DateTime = DateTime.Parse("1/1/1753 12:00:00 AM")
-            Dim dtE As DateTime = DateTime.Parse("1/1/9999 11:59:59 PM")
+            Dim dtS As DateTime = New DateTime(1753, 1, 1, 0, 0, 0)
+            Dim dtE As DateTime = New DateTime(9999, 1, 1, 23, 59, 59)
 
             Dim aSort As Act.Framework.Activities.ActivityFieldDescriptor = _
               New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.Subject)

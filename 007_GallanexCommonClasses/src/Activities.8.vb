@@ -61,8 +61,8 @@ Partial Public Class Activities
   Try
    ' These bounds match the SQL Server datetime range, so the query covers every date an activity
    ' can have.
-   Dim dtStartDate As Date = Date.Parse("1/1/1753 12:00:00 AM")
-   Dim dtEndDate As Date = Date.Parse("1/1/9999 11:59:59 PM")
+   Dim dtStartDate As Date = New Date(1753, 1, 1, 0, 0, 0)
+   Dim dtEndDate As Date = New Date(9999, 1, 1, 23, 59, 59)
    Dim sdStart As ActivityFieldDescriptor
    sdStart = New ActivityFieldDescriptor(ActivityField.ContextDate)
    Dim cfStart As ActivitySortCriteria
@@ -274,6 +274,7 @@ Partial Public Class Activities
      End If
     Next
    End If
+   Return bFound
 
   Catch ex As Exception
    Throw ex
@@ -309,7 +310,7 @@ Partial Public Class Activities
        If Not lFldDesc Is Nothing Then
         If dsTasks.Tables("Contacts").Columns(col.DataMember) Is Nothing Then   'if col not found in .NET ds as yet
          If dsTasks.Tables("Contacts").Columns(col.DataMember) Is Nothing Then
-          dsTasks.Tables("Contacts").Columns.Add(col.DataMember, System.Type.GetType(lFldDesc.PropertyType.FullName))
+          dsTasks.Tables("Contacts").Columns.Add(col.DataMember, If(System.Type.GetType(lFldDesc.PropertyType.FullName), System.Type.GetType("System.Object")))
          End If
         End If
        End If
@@ -498,7 +499,7 @@ Partial Public Class Activities
   Try
    Dim bIsEventDate As Boolean = False
 
-   If Not drv("Type") Is Nothing Then
+   If Not drv("Type") Is Nothing AndAlso Not IsDBNull(drv("Type")) Then
     ' Rows whose Type contains "EventDate:" are treated as event dates. The late-bound indexof
     ' call relies on the value being a String at run time.
     If drv("Type").indexof("EventDate:") <> -1 Then
@@ -515,7 +516,7 @@ Partial Public Class Activities
    Dim drv As GridEXRow = GridSelectedItem.GetRow
    Dim bIsEventDate As Boolean = False
 
-   If Not drv.DataRow.item("Type") Is Nothing Then
+   If Not drv.DataRow.item("Type") Is Nothing AndAlso Not IsDBNull(drv.DataRow.Item("Type")) Then
     ' This applies the same "EventDate:" rule to the data row behind the selected grid item.
     If drv.DataRow.Item("Type").indexof("EventDate:") <> -1 Then
      IsEventDate = True

@@ -237,6 +237,7 @@ Partial Public Class Activities
                     End If
                 Next
             End If
+            Return pExists
         Catch ex As Exception
             Throw ex
 
@@ -517,7 +518,7 @@ End Sub
     Public Shared Function IsEventDate(ByVal drv As DataRowView) As Boolean
         Try
             Dim result As Boolean = False
-            If Not drv.Item("Type") Is Nothing Then
+            If Not drv.Item("Type") Is Nothing AndAlso Not IsDBNull(drv.Item("Type")) Then
                 ' The value is read late-bound, so the call depends on Type holding a string at
                 ' run time.
                 If drv.Item("Type").indexof("EventDate:") <> -1 Then
@@ -535,7 +536,7 @@ End Sub
             ' The grid row's bound DataRow is checked the same way as the DataRowView overload.
             Dim oRow As Janus.Windows.GridEX.GridEXRow = GridSelectedItem.GetRow
             Dim result As Boolean = False
-            If oRow.DataRow.item("Type") IsNot Nothing Then
+            If oRow.DataRow.item("Type") IsNot Nothing AndAlso Not IsDBNull(oRow.DataRow.Item("Type")) Then
                 If oRow.DataRow.Item("Type").indexof("EventDate:") <> -1 Then
                     result = True
                 End If
