@@ -264,7 +264,9 @@ Partial Public Class Activities
                     Dim memo As String = CurrentActivity.Details
                     ' Details are converted from the stored memo format to plain text through
                     ' a new RichTextBox before they go into a grid or document.
-                    memo = RTF.ConvertMEMOtoASC(memo, New RichTextBox)
+                    Using rtfBox As New RichTextBox
+                        memo = RTF.ConvertMEMOtoASC(memo, rtfBox)
+                    End Using
                     sString = memo
                 Case "ACTIVITY.EventName".ToUpper, "ACTIVITY EventName".ToUpper
                     sString = CurrentActivity.EventName.ToString

@@ -88,9 +88,10 @@ Partial Public Class Activities
                         ' RTF; loading it into a RichTextBox and reading Text strips the
                         ' formatting.
                         If CurrentActivity.Details.Substring(0, 5) = "{\rtf" Then
-                            Dim rtfText As RichTextBox = New RichTextBox()
-                            rtfText.Rtf = CurrentActivity.Details
-                            sValue = rtfText.Text
+                            Using rtfText As RichTextBox = New RichTextBox()
+                                rtfText.Rtf = CurrentActivity.Details
+                                sValue = rtfText.Text
+                            End Using
                         Else
                             sValue = CurrentActivity.Details.ToString()
                         End If
@@ -212,8 +213,6 @@ Partial Public Class Activities
                     sValue = dStartTime.ToShortTimeString
                 Case "ACTIVITY.TimeAndDurationString".ToUpper, "ACTIVITY TimeAndDurationString".ToUpper
                     sValue = DateString.GetFormattedTime(CurrentActivity.StartTime.ToShortTimeString, HourFormat) & " - " & DateString.GetFormattedTime(CurrentActivity.EndTime.ToShortTimeString, HourFormat) & " [" & CurrentActivity.Duration & "]"
-                    Dim dStartTime As Date = CurrentActivity.StartTime
-                    sValue = DateString.GetFormattedTime(dStartTime.ToShortTimeString, HourFormat) & " - " & DateString.GetFormattedTime(CurrentActivity.EndTime.ToShortTimeString, HourFormat)
                 Case "ACTIVITY.TimeString".ToUpper, "ACTIVITY TimeString".ToUpper
                     Dim dStartTime As Date = CurrentActivity.StartTime
                     sValue = DateString.GetFormattedTime(dStartTime.ToShortTimeString, HourFormat) & " - " & DateString.GetFormattedTime(CurrentActivity.EndTime.ToShortTimeString, HourFormat)

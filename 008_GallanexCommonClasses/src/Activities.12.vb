@@ -64,9 +64,10 @@ Partial Public Class Activities
                         If CurrentActivity.Details.StartsWith("{\rtf") Then
                             ' The RichTextBox parses the RTF so that only the plain text, without
                             ' markup, goes into the output.
-                            Dim tempRichTextBox As New System.Windows.Forms.RichTextBox
-                            tempRichTextBox.Rtf = CurrentActivity.Details
-                            sOut = tempRichTextBox.Text
+                            Using tempRichTextBox As New System.Windows.Forms.RichTextBox
+                                tempRichTextBox.Rtf = CurrentActivity.Details
+                                sOut = tempRichTextBox.Text
+                            End Using
                         Else
                             sOut = CurrentActivity.Details.ToString
                         End If
