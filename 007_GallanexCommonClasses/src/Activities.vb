@@ -32,9 +32,10 @@ Partial Public Class Activities
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
 
+        Dim dbconnection As OleDbConnection = Nothing
+        Dim reader As OleDbDataReader = Nothing
         Try
             Dim dbcommand As OleDbCommand
-            Dim dbconnection As OleDbConnection
             Dim dt As DataTable
             Dim dcs As List(Of DataColumn)
 
@@ -50,7 +51,7 @@ Partial Public Class Activities
 
             ' SchemaOnly returns column metadata without running the query for rows, so SELECT
             ' * only defines the column set.
-            Dim reader As OleDbDataReader = dbcommand.ExecuteReader(CommandBehavior.SchemaOnly)
+            reader = dbcommand.ExecuteReader(CommandBehavior.SchemaOnly)
             Dim schema As DataTable = reader.GetSchemaTable()
             dt = New DataTable("ACTIVITY")
             dcs = New List(Of DataColumn)
@@ -85,7 +86,12 @@ Partial Public Class Activities
             Throw ex
 
         Finally
-
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
+            If dbconnection IsNot Nothing Then
+                dbconnection.Dispose()
+            End If
         End Try
 
     End Function
@@ -257,10 +263,10 @@ Partial Public Class Activities
                     Dim cActivityTemplate As Act.Framework.Activities.ActivityTemplate = Nothing
 
                     cActivityTemplate = HostFramework.Activities.CreateActivity(aActivityType)
-                    ' The caller's contacts are set before SetContactsandAssociations runs, so
-                    ' that call decides the final contact list.
-                    cActivityTemplate.ActivityContacts = New Act.Framework.Activities.ActivityContactCollection(ContactList)
+                    ' The caller's contacts are set after SetContactsandAssociations runs, so
+                    ' they decide the final contact list.
                     Activities.SetContactsandAssociations(HostApplication, HostFramework, cActivityTemplate)
+                    cActivityTemplate.ActivityContacts = New Act.Framework.Activities.ActivityContactCollection(ContactList)
 
                     cActivityTemplate.Update()
 

@@ -48,9 +48,9 @@ Partial Public Class Activities
                     'Construct new activity from template
                     Dim template As Act.Framework.Activities.ActivityTemplate = Nothing
                     template = HostFramework.Activities.CreateActivity(aActivityType)
-                    template.ActivityContacts = New Act.Framework.Activities.ActivityContactCollection(ContactList)
-
                     SetContactsandAssociations(HostApplication, HostFramework, template)
+                    ' Set after SetContactsandAssociations, which replaces the template's contacts.
+                    template.ActivityContacts = New Act.Framework.Activities.ActivityContactCollection(ContactList)
 
                     ' Update must come before GetActivityByGuid, because the activity is read
                     ' back by the id of the saved template. The activity exists from here on,

@@ -324,10 +324,10 @@ Partial Public Class Activities
   ''' </summary>
   Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String, ByVal isExtended As Boolean) As DataTable
     Dim activityCommand As OleDbCommand
-    Dim activityDataConnection As OleDbConnection
+    Dim activityDataConnection As OleDbConnection = Nothing
     Dim activityDataTable As DataTable
     Dim aColumns As List(Of DataColumn)
-    Dim activityReader As OleDbDataReader
+    Dim activityReader As OleDbDataReader = Nothing
 
     Dim dtSchema As DataTable
     Try
@@ -395,6 +395,8 @@ Partial Public Class Activities
     Catch ex As Exception
       Throw ex
     Finally
+      If activityReader IsNot Nothing Then activityReader.Close()
+      If activityDataConnection IsNot Nothing Then activityDataConnection.Dispose()
     End Try
   End Function
 
