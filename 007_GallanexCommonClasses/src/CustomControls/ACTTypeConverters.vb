@@ -366,15 +366,15 @@ Namespace CustomControls
             StringArray.Add("(none)")
 
             ' This reads the components of the design container. The loop variable is typed
-            ' Control, so each component is cast to Control as it is read.
-            For Each c As Control In context.Container.Components
+            ' IComponent, so non-visual components are read without a cast to Control.
+            For Each c As IComponent In context.Container.Components
 
                 ' Only TabControlGallanex instances are offered, and they are identified by their
                 ' Name.
                 If TypeOf (c) Is TabControlGallanex Then
 
 
-                    StringArray.Add(c.Name)
+                    StringArray.Add(DirectCast(c, TabControlGallanex).Name)
                 End If
             Next
 
