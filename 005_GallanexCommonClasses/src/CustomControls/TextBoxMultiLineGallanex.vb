@@ -892,8 +892,9 @@ Namespace CustomControls
                         Case "Record Creator"
                             ' Creator and last editor are shown read-only. Any error while
                             ' matching, such as having no current record, is swallowed by the
-                            ' empty Catch below and the selection is left as it was.
+                            ' Catch below. When no user matches, nothing is selected.
                             Me.Enabled = False
+                            Me.SelectedIndex = -1
                             For Each entity As Act.Framework.Users.User In Me.Items
                                 If entity.DisplayName = CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
                                     Me.SelectedItem = entity
@@ -903,6 +904,7 @@ Namespace CustomControls
                             Next
                         Case "Last Edited By"
                             Me.Enabled = False
+                            Me.SelectedIndex = -1
                             If Me.EntityBindingSource.Current IsNot Nothing Then
 
                                 For Each entity As Act.Framework.Users.User In Me.Items
@@ -919,11 +921,12 @@ Namespace CustomControls
                             ' Me_SelectedIndexChanged. Removing before adding also keeps repeated
                             ' refreshes from subscribing the handler twice.
                             RemoveHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
+                            Me.SelectedIndex = -1
                             If Me.EntityBindingSource.Current IsNot Nothing Then
                                 For Each entity As Act.Framework.Users.User In Me.Items
                                     ' Record Manager is matched by user ID, while creator and last
-                                    ' editor are matched by display name. If no user matches, the
-                                    ' previous selection stays.
+                                    ' editor are matched by display name. If no user matches,
+                                    ' nothing is selected.
                                     If entity.ID = CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex).RecordManagerID Then
                                         Me.SelectedItem = entity
                                         Exit For
@@ -937,7 +940,7 @@ Namespace CustomControls
                     End Select
 
                 Catch
-
+                    If Me.ACTField = "Record Manager" Then AddHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
                 End Try
 
 

@@ -301,8 +301,9 @@ Public Class ACTUsersDropDown
                             Case "Record Creator"
                                 ' Creator and editor are matched by DisplayName. If two users
                                 ' share a name, the first in list order wins. If nothing matches,
-                                ' the selection does not change.
+                                ' nothing is selected.
                                 Enabled = False  'Display only fields
+                                SelectedIndex = -1
                                 For Each u As Act.Framework.Users.User In Items
                                     If u.DisplayName = CType(EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
                                         SelectedItem = u
@@ -311,6 +312,7 @@ Public Class ACTUsersDropDown
                                 Next
                             Case "Last Edited By"
                                 Enabled = False 'Display only fields
+                                SelectedIndex = -1
                                 If Not EntityBindingSource.Current Is Nothing Then
                                     For Each u As Act.Framework.Users.User In Items
                                         If u.DisplayName = CType(EntityBindingSource.Current, CustomSubEntityGallanex).LastEditor Then
@@ -324,6 +326,7 @@ Public Class ACTUsersDropDown
                                 ' Detached while the selection is set from the record, so syncing
                                 ' does not write the manager straight back.
                                 RemoveHandler SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
+                                SelectedIndex = -1
                                 If Not EntityBindingSource.Current Is Nothing Then
                                     For Each u As Act.Framework.Users.User In Items
                                         ' The manager is matched by user ID, not by display name.
@@ -342,6 +345,7 @@ Public Class ACTUsersDropDown
                     End If
                 Catch
                     'Some entities might not have record creator, last editor or manager, so ignore
+                    If ACTField = "Record Manager" Then AddHandler SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
                 End Try
 
             End If

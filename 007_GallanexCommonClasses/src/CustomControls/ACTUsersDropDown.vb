@@ -295,8 +295,8 @@ Public Class ACTUsersDropDown
             ' is missing.
             If Me.EntityManager Is Nothing Then Throw New Exception("Entity Manager name can not be blank: RefreshUI")
             Me.Enabled = True
-            ' Errors while selecting, such as no current item or a failed cast, are swallowed here
-            ' without logging. Only errors from the setup above reach the log.
+            ' Errors while selecting, such as no current item or a failed cast, are logged here
+            ' and the manager selection handler is attached again.
             Try
 
                 ' ACTField must match these labels exactly, including case and spaces. Any other
@@ -304,11 +304,11 @@ Public Class ACTUsersDropDown
                 Select Case Me.ACTField
                     Case "Record Creator"
                         Me.Enabled = False
+                        Me.SelectedIndex = -1
                         Dim x As Act.Framework.Users.User
                         For Each x In Me.Items
                             ' Creator and last editor are matched by display name, so the first
-                            ' user with that name wins. If nothing matches, the previous selection
-                            ' stays.
+                            ' user with that name wins. If nothing matches, nothing is selected.
                             If x.DisplayName = DirectCast(Me.EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
                                 Me.SelectedItem = x
                                 Exit For
@@ -317,6 +317,7 @@ Public Class ACTUsersDropDown
 
                     Case "Last Edited By"
                         Me.Enabled = False
+                        Me.SelectedIndex = -1
                         Dim x As Act.Framework.Users.User
                         For Each x In Me.Items
                             If x.DisplayName = DirectCast(Me.EntityBindingSource.Current, CustomSubEntityGallanex).LastEditor Then
@@ -331,6 +332,7 @@ Public Class ACTUsersDropDown
                         ' handler that is not attached does nothing, so the first refresh is fine
                         ' and only one handler is ever attached.
                         RemoveHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
+                        Me.SelectedIndex = -1
 
                         Dim x As Act.Framework.Users.User
                         For Each x In Me.Items
@@ -345,8 +347,9 @@ Public Class ACTUsersDropDown
                     Case Else
                         Me.Enabled = False
                 End Select
-            Catch
-
+            Catch ex As Exception
+                LogError.Write(ex, "TextBoxGallanex:RefreshUI")
+                If Me.ACTField = "Record Manager" Then AddHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
             End Try
 
 

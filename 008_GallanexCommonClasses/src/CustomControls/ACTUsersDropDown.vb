@@ -303,10 +303,11 @@ Public Class ACTUsersDropDown
                     Select Case Me.ACTField
                         Case "Record Creator"
                             Me.Enabled = False
+                            Me.SelectedIndex = -1
                             For Each x As Act.Framework.Users.User In Me.Items
                                 ' The creator and last editor are matched by display name, but the
-                                ' manager is matched by ID. When no user matches, the previous
-                                ' selection stays.
+                                ' manager is matched by ID. When no user matches, nothing is
+                                ' selected.
                                 If x.DisplayName = CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
                                     Me.SelectedItem = x
                                     Exit For
@@ -315,6 +316,7 @@ Public Class ACTUsersDropDown
                         Case "Last Edited By"
                             ' The last editor is shown read-only, just as the creator is.
                             Me.Enabled = False
+                            Me.SelectedIndex = -1
                             For Each x As Act.Framework.Users.User In Me.Items
                                 If x.DisplayName = CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex).LastEditor Then
                                     Me.SelectedItem = x
@@ -326,6 +328,7 @@ Public Class ACTUsersDropDown
                             ' The handler is detached while the selection is set from the record,
                             ' so loading a record does not write its manager back.
                             RemoveHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
+                            Me.SelectedIndex = -1
                             For Each x As Act.Framework.Users.User In Me.Items
                                 If x.ID = CType(Me.EntityBindingSource.Current, CustomSubEntityGallanex).RecordManagerID Then
                                     Me.SelectedItem = x
@@ -335,11 +338,12 @@ Public Class ACTUsersDropDown
                             AddHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
                         Case Else
                             ' A null current record throws inside this Select, and the exception
-                            ' is swallowed.
+                            ' is logged below.
                             Me.Enabled = False
                     End Select
                 Catch ex As Exception
-
+                    Utilities.LogError.Write(ex, "TextBoxGallanex:RefreshUI")
+                    If Me.ACTField = "Record Manager" Then AddHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
                 End Try
                 SetVisibleControls()
 
