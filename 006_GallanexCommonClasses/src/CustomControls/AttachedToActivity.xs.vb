@@ -538,8 +538,8 @@ Namespace CustomControls
                 ' the question is asked once and later calls return at this check.
                 If Me.Enabled = True Then
                     ' When the extended tables are missing, Yes installs them and the method
-                    ' carries on to the refresh. An install failure is logged and the refresh
-                    ' continues.
+                    ' carries on to the refresh. An install failure is logged and reported, and
+                    ' the refresh is skipped.
                     If CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework) = False Then
 
                         If MessageBox.Show("Could not list activities because activity tracking is not enabled." & ControlChars.Cr & ControlChars.Cr & _
@@ -551,9 +551,12 @@ Namespace CustomControls
                             Catch ex As Exception
 
                                 LogError.Write(ex, "ExtendedCustomTablesInstalled")
+                                MessageBox.Show("Activity tracking could not be enabled.", "Gallanex.UI.Impact.v12", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                                Exit Sub
                             End Try
                         Else
                             Me.Enabled = False
+                            Exit Sub
                         End If
 
                     End If

@@ -39,13 +39,16 @@ Namespace CustomControls
                                 Dim pref As New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\Gallanex.UI.Toolkit\", HostFramework.SupplementalFileManager.Workgroup.Path.ToString)
                                 CustomSubEntityRelations.ExtendedCustomTablesInstalled(HostFramework, Nothing, pref, Nothing, False, False)
                             Catch ex As Exception
-                                ' A failed setup is only logged; the refresh below still runs.
+                                ' A failed setup is logged and reported, and the refresh is skipped.
                                 LogError.Write(ex, "ExtendedCustomTablesInstalled")
+                                MessageBox.Show("Activity tracking could not be enabled.", "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Sub
                             End Try
                         Else
                             ' Declining disables the panel, so every later call stops at the
                             ' Enabled check without asking again.
                             Me.Enabled = False
+                            Exit Sub
                         End If
                     End If
                 Else

@@ -567,11 +567,14 @@ Namespace CustomControls
 
                             Catch ex As Exception
                                 LogError.Write(ex, "ExtendedCustomTablesInstalled")
+                                System.Windows.Forms.MessageBox.Show("Activity tracking could not be enabled.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Exit Sub
                             End Try
                         Else
                             ' Disabling the control stops the prompt from reappearing, because
                             ' RefreshUI runs on every paint.
                             Me.Enabled = False
+                            Exit Sub
                         End If
                     End If
                 Else
