@@ -160,6 +160,7 @@ Partial Public Class AttachedToCustomTable
                         Dim message As String = "Are you sure you want to delete these " & GridEX_CustomTables.SelectedItems.Count.ToString & " " & ChildEntityManager.ManagedEntity.DisplayName & " records?" & vbCr & vbCr & "Deleting cannot be undone."
                         If MessageBox.Show(message, "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                             Dim deleted As Boolean = False
+                            Dim failed As Boolean = False
                             For Each selectedItem As GridEXSelectedItem In GridEX_CustomTables.SelectedItems
                                 Dim rowEntity As CustomSubEntityGallanex = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(selectedItem.GetRow.DataRow(RecordGUIDColumnKey).ToString), ChildEntityManager)
                                 If rowEntity IsNot Nothing Then
@@ -170,14 +171,14 @@ Partial Public Class AttachedToCustomTable
                                         If deleted Then
                                             RaiseEvent EventAfterDelete(rowEntity, args)
                                         End If
+                                        failed = Not deleted
                                     End If
                                 End If
                                 Application.DoEvents()
                                 ' deleted holds the result of the latest delete that was
                                 ' attempted. A row that is skipped or cancelled keeps the previous
-                                ' value, so the loop stops at the first failed delete, or right
-                                ' away if the first row is skipped.
-                                If Not deleted Then
+                                ' value, and the loop stops only at the first failed delete.
+                                If failed Then
                                     Exit For
                                 End If
                             Next

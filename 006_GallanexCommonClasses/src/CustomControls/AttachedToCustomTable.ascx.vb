@@ -24,8 +24,7 @@ Partial Public Class AttachedToCustomTable
         Try
             Try
                 ' Unsaved current contact, company or group records are persisted before anything
-                ' is attached to them. Any failure in this step is ignored and creation still goes
-                ' ahead.
+                ' is attached to them. A failure in this step is logged and ends the creation.
                 If HostApplication IsNot Nothing Then
                     If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
                         If CType(HostApplication.ApplicationState.CurrentContact, Contact).IsNew Then
@@ -44,7 +43,8 @@ Partial Public Class AttachedToCustomTable
                     End If
                 End If
             Catch ex As Exception
-                Dim aa = ""
+                LogError.Write(ex, "SubItemNew:SaveCurrent")
+                Exit Function
             End Try
             Dim mContacts As ContactList = Nothing
             Dim mCompany As CompanyList = Nothing
@@ -72,19 +72,20 @@ Partial Public Class AttachedToCustomTable
                     Case ContactAddMode.PickfromAttactCompanyContacts
                         mContacts = Classes.CustomSubEntity.GetContactsfromPicker(CType(HostApplication, Act.UI.ActApplication), HostFramework, EntityBindingSource.Current, PreferencesNetwork.GetValue("ACT.Entity.Contact.Text"), IIf(PreferencesNetwork.GetValue("ExtendedPickerForm") = "TRUE", True, False), True, True, Gallanex.Common.Utilities.GallanexEnumorators.ApplicationMode.Contacts)
                     Case ContactAddMode.PickfromContactAttached
-                        ' One attached contact is used directly. With more than one, the user
-                        ' picks from a dialog and only the first selected entry is attached. If
-                        ' the parent has no contact list, no contacts are attached.
+                        ' One attached contact is used directly. With any other count, the user
+                        ' picks from a dialog and only the first selected entry is attached; with
+                        ' none selected, or no contact list on the parent, none is attached.
                         Dim mList As ContactList = EntityBindingSource.Current.GetContacts(Nothing)
                         If mList IsNot Nothing Then
                             If mList.Count = 1 Then
                                 mContacts = mList
                             Else
-                                Dim Sel As New frmSelectAttachedUsers(mList, HostApplication.ApplicationState.CurrentContact)
-                                ' Cancelling the dialog ends the method with Nothing, before any
-                                ' event is raised or item created.
-                                If Sel.ShowDialog <> DialogResult.OK Then Exit Function
-                                mContacts = HostFramework.Contacts.GetContactAsContactList(Sel.lbUsers.SelectedItems(0))
+                                Using Sel As New frmSelectAttachedUsers(mList, HostApplication.ApplicationState.CurrentContact)
+                                    ' Cancelling the dialog ends the method with Nothing, before any
+                                    ' event is raised or item created.
+                                    If Sel.ShowDialog <> DialogResult.OK Then Exit Function
+                                    If Sel.lbUsers.SelectedItems.Count > 0 Then mContacts = HostFramework.Contacts.GetContactAsContactList(Sel.lbUsers.SelectedItems(0))
+                                End Using
                             End If
                         End If
                 End Select

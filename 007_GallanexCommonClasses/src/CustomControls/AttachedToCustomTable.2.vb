@@ -40,7 +40,7 @@ Partial Public Class AttachedToCustomTable
 
         Try
             ' New, unsaved current records are saved before their lists are built for the new
-            ' entry. Any failure here is ignored and the add goes on.
+            ' entry. A failure here is logged and ends the add.
             Try
                 If HostApplication IsNot Nothing Then
                     If HostApplication.ApplicationState.CurrentContact IsNot Nothing Then
@@ -61,7 +61,8 @@ Partial Public Class AttachedToCustomTable
 
                 End If
             Catch ex As Exception
-
+                LogError.Write(ex, "SubItemNew:SaveCurrent")
+                Exit Sub
             End Try
 
             ' Lists still Nothing after this block are passed as Nothing to the add.
@@ -75,19 +76,22 @@ Partial Public Class AttachedToCustomTable
                 If ACTUseCurrentContacGroupCompany Then
                     ' With exactly one contact on the parent, that contact is used as is. With any
                     ' other count, including zero, the user picks one, and only the first selected
-                    ' contact is linked. Cancelling the dialog ends the add before any event is
-                    ' raised.
+                    ' contact is linked; with none selected, no contact is linked. Cancelling the
+                    ' dialog ends the add before any event is raised.
                     If ACTVerifyContactWhenAdding Then
                         Dim mTempContactList As ContactList = EntityBindingSource.Current.GetContacts
                         If mTempContactList IsNot Nothing Then
                             If mTempContactList.Count = 1 Then
                                 mContactList = mTempContactList
                             Else
-                                Dim mfrmSelectUsers As New frmSelectAttachedUsers(mTempContactList, HostApplication.ApplicationState.CurrentContact)
-                                If mfrmSelectUsers.ShowDialog <> DialogResult.OK Then
-                                    Exit Sub
-                                End If
-                                mContactList = Me.HostFramework.Contacts.GetContactAsContactList(CType(mfrmSelectUsers.lbUsers.SelectedItems(0), Contact))
+                                Using mfrmSelectUsers As New frmSelectAttachedUsers(mTempContactList, HostApplication.ApplicationState.CurrentContact)
+                                    If mfrmSelectUsers.ShowDialog <> DialogResult.OK Then
+                                        Exit Sub
+                                    End If
+                                    If mfrmSelectUsers.lbUsers.SelectedItems.Count > 0 Then
+                                        mContactList = Me.HostFramework.Contacts.GetContactAsContactList(CType(mfrmSelectUsers.lbUsers.SelectedItems(0), Contact))
+                                    End If
+                                End Using
                             End If
                         End If
                     Else
@@ -115,11 +119,14 @@ Partial Public Class AttachedToCustomTable
                                 mContactList = mTempContactList
                             Else
                                 Dim lb1 As String = ""
-                                Dim mfrmSelectUsers As New frmSelectAttachedUsers(mTempContactList, HostApplication.ApplicationState.CurrentContact)
-                                If mfrmSelectUsers.ShowDialog <> DialogResult.OK Then
-                                    Exit Sub
-                                End If
-                                mContactList = Me.HostFramework.Contacts.GetContactAsContactList(CType(mfrmSelectUsers.lbUsers.SelectedItems(0), Contact))
+                                Using mfrmSelectUsers As New frmSelectAttachedUsers(mTempContactList, HostApplication.ApplicationState.CurrentContact)
+                                    If mfrmSelectUsers.ShowDialog <> DialogResult.OK Then
+                                        Exit Sub
+                                    End If
+                                    If mfrmSelectUsers.lbUsers.SelectedItems.Count > 0 Then
+                                        mContactList = Me.HostFramework.Contacts.GetContactAsContactList(CType(mfrmSelectUsers.lbUsers.SelectedItems(0), Contact))
+                                    End If
+                                End Using
                             End If
                         End If
                     Else
@@ -300,11 +307,11 @@ Partial Public Class AttachedToCustomTable
                                 Dim mRecordGUID As Guid = mGridEXSelectedItem.GetRow.DataRow.item(RecordGUIDColumnKey)
                                 Dim mCustomSubEntity As CustomSubEntityGallanex = GetCustomSubEntityByGuid(mRecordGUID, ChildEntityManager)
                                 If mCustomSubEntity IsNot Nothing Then
-                                    Dim mCustomEntityFieldDescriptorID As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
+                                    Dim mCustomEntityFieldDescriptorID As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityID", ChildEntityManager)
                                     If mCustomEntityFieldDescriptorID IsNot Nothing Then
                                         mCustomEntityFieldDescriptorID.SetValue(mCustomSubEntity, "")
                                     End If
-                                    Dim mCustomEntityFieldDescriptorParentID As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityName", EntityManager)
+                                    Dim mCustomEntityFieldDescriptorParentID As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityName", ChildEntityManager)
                                     If mCustomEntityFieldDescriptorParentID IsNot Nothing Then
                                         mCustomEntityFieldDescriptorParentID.SetValue(mCustomSubEntity, "")
                                     End If
@@ -320,7 +327,7 @@ Partial Public Class AttachedToCustomTable
                                 End If
 
                             Next
-                            Return mCanceled
+                            Return Not mCanceled
                         Else
                             Return False
                         End If
@@ -368,6 +375,7 @@ Partial Public Class AttachedToCustomTable
                         Dim mMessage As String = "Are you sure you want to delete these " & GridEX_CustomTables.SelectedItems.Count.ToString & " " & ChildEntityManager.ManagedEntity.DisplayName & " records?" & vbCr & vbCr & "Deleting cannot be undone."
                         If MessageBox.Show(mMessage, "Gallanex.UI.Impact.v4", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                             Dim mDeleted As Boolean = False
+                            Dim mFailed As Boolean = False
                             For Each mGridEXSelectedItem As Janus.Windows.GridEX.GridEXSelectedItem In GridEX_CustomTables.SelectedItems
                                 Dim mRecordGUID As Guid = mGridEXSelectedItem.GetRow.DataRow.item(RecordGUIDColumnKey)
                                 Dim mCustomSubEntity As CustomSubEntityGallanex = GetCustomSubEntityByGuid(mRecordGUID, ChildEntityManager)
@@ -379,6 +387,7 @@ Partial Public Class AttachedToCustomTable
                                         If mDeleted Then
                                             RaiseEvent EventAfterDelete(mCustomSubEntity, mCustomEntityItemEventArgs)
                                         End If
+                                        mFailed = Not mDeleted
                                     End If
 
                                 End If
@@ -386,10 +395,9 @@ Partial Public Class AttachedToCustomTable
 
 
                                 ' mDeleted is set only by SubEntityItemDelete. The loop stops
-                                ' after a delete that returns False, or when the first item is
-                                ' cancelled or not found. A later cancelled or missing item keeps
-                                ' the previous result.
-                                If Not mDeleted Then
+                                ' after a delete that returns False. A cancelled or missing item
+                                ' is skipped and keeps the previous result.
+                                If mFailed Then
                                     Exit For
                                 End If
 

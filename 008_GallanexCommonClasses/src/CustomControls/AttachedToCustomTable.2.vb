@@ -106,8 +106,8 @@ Namespace CustomControls
             Try
 
                 ' Saves any new current contact, company or group before the child is created, so
-                ' they exist in the database and can be attached. Errors here are swallowed so the
-                ' add still proceeds.
+                ' they exist in the database and can be attached. An error here is logged and ends
+                ' the add.
                 Try
 
                     'Timing of new entity.  
@@ -128,7 +128,8 @@ Namespace CustomControls
 
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "SubItemNew:SaveCurrent")
+                    Exit Sub
                 End Try
 
                 Dim XContacts As ContactList = Nothing
@@ -172,23 +173,25 @@ Namespace CustomControls
                             Dim tmpContacts As ContactList = Me.EntityBindingSource.Current.GetContacts(Nothing)
                             If tmpContacts IsNot Nothing Then
 
-                                ' A single attached contact is used without asking. With more than
-                                ' one, the user picks, and only the first selected item is
-                                ' attached. If tmpContacts is Nothing, no contact is attached.
+                                ' A single attached contact is used without asking. With any other
+                                ' count, the user picks, and only the first selected item is
+                                ' attached. With none selected, or if tmpContacts is Nothing, no
+                                ' contact is attached.
                                 If tmpContacts.Count = 1 Then
                                     XContacts = tmpContacts
 
                                 Else
                                     'show picker of attach contacts....
-                                    Dim frm As New frmSelectAttachedUsers(tmpContacts, HostApplication.ApplicationState.CurrentContact)
+                                    Using frm As New frmSelectAttachedUsers(tmpContacts, HostApplication.ApplicationState.CurrentContact)
 
-                                    ' Cancelling the picker leaves the Sub before any record is
-                                    ' created or any event is raised.
-                                    If frm.ShowDialog <> Windows.Forms.DialogResult.OK Then
-                                        Exit Sub
-                                    Else
-                                        XContacts = HostFramework.Contacts.GetContactAsContactList(frm.lbUsers.SelectedItems(0))
-                                    End If
+                                        ' Cancelling the picker leaves the Sub before any record is
+                                        ' created or any event is raised.
+                                        If frm.ShowDialog <> Windows.Forms.DialogResult.OK Then
+                                            Exit Sub
+                                        ElseIf frm.lbUsers.SelectedItems.Count > 0 Then
+                                            XContacts = HostFramework.Contacts.GetContactAsContactList(frm.lbUsers.SelectedItems(0))
+                                        End If
+                                    End Using
                                 End If
 
                             End If

@@ -349,6 +349,7 @@ Namespace CustomControls
                                 MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
                                 Dim mError As Boolean = False
+                                Dim mFailed As Boolean = False
 
                                 For Each selectedrow As GridEXSelectedItem In GridEX_CustomTables.SelectedItems
 
@@ -360,7 +361,7 @@ Namespace CustomControls
                                         ' Shared Events 
                                         RaiseEvent BeforeDeleteEvent(seDelete, mEventHandlerArgs)
                                         ' A cancelled row is skipped and mError keeps its previous
-                                        ' value. If the first row is cancelled, the loop stops.
+                                        ' value.
                                         If Not mEventHandlerArgs.Cancel Then
 
                                             ' This is overwritten for every attempted row, so the
@@ -368,6 +369,7 @@ Namespace CustomControls
                                             ' reflects the last row attempted.
                                             mError = CustomSubEntity.SubEntityItemDelete(Me.ChildEntityBindingSource, seDelete)
                                             If mError Then RaiseEvent AfterDeleteEvent(seDelete, mEventHandlerArgs)
+                                            mFailed = Not mError
 
                                         End If
 
@@ -375,7 +377,7 @@ Namespace CustomControls
                                     End If
                                     Application.DoEvents()
 
-                                    If Not mError Then
+                                    If mFailed Then
                                         Exit For
                                     End If
                                 Next
