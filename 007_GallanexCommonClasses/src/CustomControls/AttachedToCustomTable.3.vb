@@ -167,6 +167,7 @@ Namespace CustomControls
 
                 LoadPreferences()
 
+                Dim newselect As Integer = GridEX_CustomTables.Row
                 'make sure a new record is not being created
                 If GridEX_CustomTables.Row <> -3 Then
                     ' Pending grid edits are committed before the row is moved and the data source
@@ -174,7 +175,6 @@ Namespace CustomControls
                     GridEX_CustomTables.UpdateData()
                     GridEX_CustomTables.Row = -3
                 End If
-                Dim newselect As Integer = GridEX_CustomTables.Row
 
                 ' The grid is unbound first so it is not attached to the table while its rows are
                 ' cleared and its columns are rebuilt below.
@@ -292,7 +292,8 @@ Namespace CustomControls
 
         Public Sub RefreshList(ByVal worker As BackgroundWorker, ByVal e As DoWorkEventArgs)
             Try
-                RefreshEntityList(GridEX_CustomTables, Nothing, ChildEntityManager, oDSsubItems, ChildEntityList, RTFTextBox)
+                RefreshEntityList(GridEX_CustomTables, worker, ChildEntityManager, oDSsubItems, ChildEntityList, RTFTextBox)
+                If worker IsNot Nothing AndAlso e IsNot Nothing AndAlso worker.CancellationPending Then e.Cancel = True
             Catch ex As Exception
                 ' This matches the exact English text of the .NET message, so under another UI
                 ' culture the same error is logged instead of being ignored.
@@ -409,7 +410,11 @@ Namespace CustomControls
                     oFrmProgressBar.Close()
                 End If
                 'WE NEED TO SORT ON DATABOUND
-                GridEX_CustomTables.AutomaticSort = True
+                If GridEX_CustomTables.InvokeRequired Then
+                    GridEX_CustomTables.Invoke(New MethodInvoker(AddressOf SetAutomaticSort))
+                Else
+                    GridEX_CustomTables.AutomaticSort = True
+                End If
 
                 SetGridExDataBinding()
             Catch ex As Exception
@@ -417,6 +422,10 @@ Namespace CustomControls
                 Throw ex
             End Try
 
+        End Sub
+
+        Private Sub SetAutomaticSort()
+            GridEX_CustomTables.AutomaticSort = True
         End Sub
 
         'you now have the datasource you now have to setup some things

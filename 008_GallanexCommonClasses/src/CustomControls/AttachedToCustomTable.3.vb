@@ -563,15 +563,15 @@ Namespace CustomControls
                 ' Preferences, unlike layouts, are reloaded on every refresh.
                 LoadPreferences()
 
+                Dim RowLocation As Integer
+                RowLocation = GridEX_CustomTables.Row
+
                 ' We found that Janus was having issues if we did not update row every time
                 If GridEX_CustomTables.Row <> -3 Then
                     ' Pending cell edits are committed before the row is moved away.
                     GridEX_CustomTables.UpdateData()
                     GridEX_CustomTables.Row = -3
                 End If
-
-                Dim RowLocation As Integer
-                RowLocation = GridEX_CustomTables.Row
 
                 ' First Clean uo
                 GridEX_CustomTables.DataSource = Nothing
@@ -658,13 +658,14 @@ Namespace CustomControls
 
 #Region "Refresh Methods"
         ''' <summary>
-        ''' The signature matches BackgroundWorker.DoWork, but neither argument is used. The list is
-        ''' filled with RTFTextBox, the field instance.
+        ''' The signature matches BackgroundWorker.DoWork: the worker gets the progress and its
+        ''' cancellation ends the fill. The list is filled with RTFTextBox, the field instance.
         ''' </summary>
         Public Sub RefreshList(ByVal worker As System.ComponentModel.BackgroundWorker, ByVal e As System.ComponentModel.DoWorkEventArgs)
 
             Try
-                RefreshEntityList(GridEX_CustomTables, Nothing, ChildEntityManager, oDSsubItems, ChildEntityList, RTFTextBox)
+                RefreshEntityList(GridEX_CustomTables, worker, ChildEntityManager, oDSsubItems, ChildEntityList, RTFTextBox)
+                If worker IsNot Nothing AndAlso e IsNot Nothing AndAlso worker.CancellationPending Then e.Cancel = True
             Catch ex As Exception
                 ' This error arises when ChildEntityList changes while being enumerated. It is
                 ' matched by its exact text and not logged.

@@ -153,7 +153,11 @@ Namespace CustomControls
                     ProgressBar.Close()
                 End If
 
-                Me.GridEX_CustomTables.AutomaticSort = True
+                If Me.GridEX_CustomTables.InvokeRequired Then
+                    Me.GridEX_CustomTables.Invoke(New MethodInvoker(Sub() Me.GridEX_CustomTables.AutomaticSort = True))
+                Else
+                    Me.GridEX_CustomTables.AutomaticSort = True
+                End If
                 SetGridExDataBinding()
 
             Catch Exception As Exception
