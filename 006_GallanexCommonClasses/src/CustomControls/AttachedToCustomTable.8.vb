@@ -403,15 +403,27 @@ Namespace CustomControls
                             Dim CompanyList = CustomSubEntity.GetCompanies(Nothing)
                             ' Only the first attached company is opened. The group and opportunity
                             ' branches below do the same with their first item.
-                            ACTAPPFunctions.ShowCompany(HostApplication, CompanyList(0))
+                            If CompanyList.Count = 0 Then
+                                MessageBox.Show("No companies attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowCompany(HostApplication, CompanyList(0))
+                            End If
                             'Groups ###########################################################################################################
                         ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("GROUP ") Then
                             Dim GroupList = CustomSubEntity.GetGroups(Nothing)
-                            ACTAPPFunctions.ShowGroup(HostApplication, GroupList(0))
+                            If GroupList.Count = 0 Then
+                                MessageBox.Show("No groups attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowGroup(HostApplication, GroupList(0))
+                            End If
                             'Opportunity ######################################################################################################
                         ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("OPPORTUNITY ") Then
                             Dim OpportunityList = CustomSubEntity.GetOpportunities(Nothing)
-                            ACTAPPFunctions.ShowOpportunity(HostApplication, OpportunityList(0))
+                            If OpportunityList.Count = 0 Then
+                                MessageBox.Show("No opportunities attached.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowOpportunity(HostApplication, OpportunityList(0))
+                            End If
                         End If
                     End If
                 End If

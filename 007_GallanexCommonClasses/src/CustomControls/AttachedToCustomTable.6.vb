@@ -145,15 +145,27 @@ Partial Public Class AttachedToCustomTable
                         tempCompanies = TaskEntity.GetCompanies(Nothing)
                         ' Only the first linked company is shown. Groups and opportunities below
                         ' work the same way.
-                        ACTAPPFunctions.ShowCompany(HostApplication, tempCompanies(0))
+                        If tempCompanies.Count = 0 Then
+                            MessageBox.Show("No companies attached.", "Gallanex.UI.Impact.Calendar.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            ACTAPPFunctions.ShowCompany(HostApplication, tempCompanies(0))
+                        End If
                     ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("GROUP ") Then
                         'show groups
                         tempGroups = TaskEntity.GetGroups(Nothing)
-                        ACTAPPFunctions.ShowGroup(HostApplication, tempGroups(0))
+                        If tempGroups.Count = 0 Then
+                            MessageBox.Show("No groups attached.", "Gallanex.UI.Impact.Calendar.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            ACTAPPFunctions.ShowGroup(HostApplication, tempGroups(0))
+                        End If
                     ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("OPPORTUNITY ") Then
                         'show opportunities
                         tempOpportunities = TaskEntity.GetOpportunities(Nothing)
-                        ACTAPPFunctions.ShowOpportunity(HostApplication, tempOpportunities(0))
+                        If tempOpportunities.Count = 0 Then
+                            MessageBox.Show("No opportunities attached.", "Gallanex.UI.Impact.Calendar.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Else
+                            ACTAPPFunctions.ShowOpportunity(HostApplication, tempOpportunities(0))
+                        End If
                     End If
                 End If
             End If

@@ -168,16 +168,28 @@ Namespace CustomControls
 
                         ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("COMPANY ") Then
                             Dim entityCompanies As CompanyList = entity.GetCompanies(Nothing)
-                            ACTAPPFunctions.ShowCompany(HostApplication, entityCompanies.Item(0))
+                            If entityCompanies.Count = 0 Then
+                                MessageBox.Show("No companies attached.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowCompany(HostApplication, entityCompanies.Item(0))
+                            End If
 
 
                         ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("GROUP ") Then
                             Dim entityGroups As GroupList = entity.GetGroups(Nothing)
-                            ACTAPPFunctions.ShowGroup(HostApplication, entityGroups.Item(0))
+                            If entityGroups.Count = 0 Then
+                                MessageBox.Show("No groups attached.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowGroup(HostApplication, entityGroups.Item(0))
+                            End If
 
                         ElseIf e.Column.DataMember.ToString.ToUpper.StartsWith("OPPORTUNITY ") Then
                             Dim entityOpportunities As OpportunityList = entity.GetOpportunities(Nothing)
-                            ACTAPPFunctions.ShowOpportunity(HostApplication, entityOpportunities.Item(0))
+                            If entityOpportunities.Count = 0 Then
+                                MessageBox.Show("No opportunities attached.", "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Else
+                                ACTAPPFunctions.ShowOpportunity(HostApplication, entityOpportunities.Item(0))
+                            End If
                         End If
 
 
