@@ -351,7 +351,7 @@ Namespace CustomControls
             UiContextMenu2Attach.Close()
             System.Windows.Forms.Application.DoEvents()
             GridEX_CustomTables.ColumnAutoResize = False
-            GridEX_CustomTables.AutoSizeColumns()
+            CurrentGridEXColumn.AutoSize()
         End Sub
 
         Private Sub ColumnsBestFitAll()

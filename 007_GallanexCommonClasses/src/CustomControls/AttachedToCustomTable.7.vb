@@ -43,7 +43,7 @@ Partial Public Class AttachedToCustomTable
 
     Private Sub OpenCustomizeColumns()
         Try
-            CustomSubEntity.AddColumnsFromFieldDescriptors(Me.HostFramework, Me.GridEX_CustomTables, EntityManager, False, False)
+            CustomSubEntity.AddColumnsFromFieldDescriptors(Me.HostFramework, Me.GridEX_CustomTables, Me.ChildEntityManager, False, False)
             Dim oManager As Object = Me.ChildEntityManager
             Dim odsChildEntitiesColumns As Preferences_Impact = Nothing
             odsChildEntitiesColumns = New Preferences_Impact(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Gallanex Impact V4\\Gallanex.UI.Toolkit\", Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString)
@@ -121,7 +121,7 @@ Partial Public Class AttachedToCustomTable
         ' Automatic resizing must be off, or the grid would stretch the columns back to its own
         ' width.
         Me.GridEX_CustomTables.ColumnAutoResize = False
-        Me.GridEX_CustomTables.AutoSizeColumns()
+        Me.CurrentGridEXColumn.AutoSize()
     End Sub
 
     Private Sub ColumnsBestFitAll()
@@ -374,7 +374,6 @@ Partial Public Class AttachedToCustomTable
             ' The invariant culture makes the rule order independent of the user's locale.
             Dim sort As New Gallanex.Common.GridEx.Sorting.ColumnKeySort(ci, Globalization.CompareOptions.StringSort)
             rules.Sort(sort)
-            Me.GridEX_CustomTables.SetDataBinding(rules, "")
 
             If Not Me.GridEX_CustomTables.RootTable Is Nothing Then
                 Me.GridEX_CustomTables.RootTable.FormatConditions.Clear()

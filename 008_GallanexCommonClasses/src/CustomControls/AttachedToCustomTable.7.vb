@@ -175,7 +175,7 @@ Partial Public Class AttachedToCustomTable
         ' Auto-resize is turned off first, because it stretches columns to fill the grid width and
         ' would override the best-fit widths.
         GridEX_CustomTables.ColumnAutoResize = False
-        GridEX_CustomTables.AutoSizeColumns()
+        CurrentGridEXColumn.AutoSize()
 
     End Sub
 
