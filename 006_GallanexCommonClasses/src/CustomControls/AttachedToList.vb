@@ -221,6 +221,7 @@ Partial Public Class AttachedToList
     Set(ByVal value As System.Windows.Forms.BindingSource)
       ' Remove before Add keeps a single subscription when the same source is assigned twice. In
       ' design mode no handler is attached.
+      If Not _EntityBindingSource Is Nothing AndAlso Not Me.DesignMode Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
       _EntityBindingSource = value
       Try
         If Not Me.DesignMode Then

@@ -230,6 +230,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal Value As BindingSource)
+                If _EntityBindingSource IsNot Nothing AndAlso Not Me.DesignMode Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = Value
                 Try
                     ' Event wiring is skipped in the designer.
@@ -999,10 +1000,10 @@ Namespace CustomControls
                 ElseIf Locater.IndexOf("@") <> -1 Then
                     If ActEnvironment.CanEmail() = True Then
                         ManagedSubEntity = Nothing
-                        ' The sub-entity is found through the contacts grid's current row and its
-                        ' "<EntityName>ID" column, whichever grid was clicked. The e-mail then
-                        ' goes to all of that sub-entity's contacts, not only the clicked address.
-                        ManagedSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(Me.GridEX_Contacts.GetRow(Me.GridEX_Contacts.Row).DataRow(Me.EntityName & "ID").ToString), Me.EntityManager)
+                        ' The sub-entity is found through the clicked grid's current row and its
+                        ' "<EntityName>ID" column. The e-mail then goes to all of that
+                        ' sub-entity's contacts, not only the clicked address.
+                        ManagedSubEntity = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(sender.GetRow(sender.Row).DataRow(Me.EntityName & "ID").ToString), Me.EntityManager)
                         If ManagedSubEntity IsNot Nothing Then
                             Me.HostApplication.UIEmailManager.CreateEmailForContactList(ManagedSubEntity.GetContacts(Nothing))
                         End If
@@ -1343,7 +1344,7 @@ Namespace CustomControls
                 If LayoutFileNameandPath_Groups.Length > 248 Then Exit Sub
                 If LayoutFileNameandPath_Opportunities Is Nothing Then LayoutFileNameandPath_Opportunities = Me.PreferencesNetwork.PreferenceFolderShared & EntityName & ".Opportunities.AttachedList"
                 If LayoutFileNameandPath_Opportunities.Length > 248 Then Exit Sub
-                If LayoutFileNameandPath_Users Is Nothing Then LayoutFileNameandPath_Users = Me.PreferencesNetwork.PreferenceFolderShared & EntityName & ".User.AttachedList"
+                If LayoutFileNameandPath_Users Is Nothing Then LayoutFileNameandPath_Users = Me.PreferencesNetwork.PreferenceFolderShared & EntityName & ".Users.AttachedList"
                 If LayoutFileNameandPath_Users.Length > 248 Then Exit Sub
                 If LayoutFileNameandPath_UsersContacts Is Nothing Then LayoutFileNameandPath_UsersContacts = Me.PreferencesNetwork.PreferenceFolderShared & EntityName & ".UsersContacts.AttachedList"
                 If LayoutFileNameandPath_UsersContacts.Length > 248 Then Exit Sub
@@ -1409,62 +1410,63 @@ Namespace CustomControls
                 If File.Exists(LayoutFileNameandPath_Contacts) Then
 
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Contacts, FileMode.Open)
-                        GridEX_Contacts.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Contacts, FileMode.Open)
+                            GridEX_Contacts.LoadLayoutFile(LayoutFileStreams)
+                        End Using
                     Catch ex As Exception
+                        LogError.Write(ex, "LoadLayouFiles.Contacts")
 
                     End Try
                 End If
                 If File.Exists(LayoutFileNameandPath_Companies) Then
 
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Companies, FileMode.Open)
-                        GridEX_Companies.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Companies, FileMode.Open)
+                            GridEX_Companies.LoadLayoutFile(LayoutFileStreams)
+                        End Using
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Companies")
                     End Try
                 End If
                 If File.Exists(LayoutFileNameandPath_Groups) Then
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Groups, FileMode.Open)
-                        GridEX_Groups.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Groups, FileMode.Open)
+                            GridEX_Groups.LoadLayoutFile(LayoutFileStreams)
+                        End Using
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Groups")
                     End Try
                 End If
                 If File.Exists(LayoutFileNameandPath_Opportunities) Then
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Opportunities, FileMode.Open)
-                        GridEX_opps.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Opportunities, FileMode.Open)
+                            GridEX_opps.LoadLayoutFile(LayoutFileStreams)
+                        End Using
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Opportunities")
                     End Try
                 End If
                 If File.Exists(LayoutFileNameandPath_Users) Then
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Users, FileMode.Open)
-                        GridEX_Users.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_Users, FileMode.Open)
+                            GridEX_Users.LoadLayoutFile(LayoutFileStreams)
+                        End Using
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Users")
                     End Try
                 End If
                 If File.Exists(LayoutFileNameandPath_UsersContacts) Then
                     Try
-                        Dim LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_UsersContacts, FileMode.Open)
-                        GridEX_UsersContacts.LoadLayoutFile(LayoutFileStreams)
-                        LayoutFileStreams.Close()
+                        Using LayoutFileStreams As New System.IO.FileStream(LayoutFileNameandPath_UsersContacts, FileMode.Open)
+                            GridEX_UsersContacts.LoadLayoutFile(LayoutFileStreams)
+                        End Using
 
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.UsersContacts")
                     End Try
                 End If
 

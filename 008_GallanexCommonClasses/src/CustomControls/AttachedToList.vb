@@ -268,6 +268,7 @@ Namespace CustomControls
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As System.Windows.Forms.BindingSource)
+                If Not _EntityBindingSource Is Nothing AndAlso Not Me.DesignMode Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
 
                 Try
@@ -1013,12 +1014,13 @@ Namespace CustomControls
                     End If
                 ElseIf table.IndexOf("@") <> -1 Then
 
-                    If Act.UI.ActEnvironment.CanEmail() Then
+                    If Act.UI.ActEnvironment.CanEmail() AndAlso TypeOf sender.GetRow(sender.Row).DataRow Is Act.Framework.Contacts.Contact Then
                         Dim subEntity As CustomSubEntityGallanex = Nothing
                         Dim alContact As Act.Framework.Contacts.Contact = Nothing
-                        ' The contact to e-mail is taken from the current row of the Contacts
-                        ' grid, whichever grid raised the click, and is looked up again by its ID.
-                        alContact = Contacts.GetContactByGuid(HostFramework, CType(GridEX_Contacts.GetRow(GridEX_Contacts.Row).DataRow, Act.Framework.Contacts.Contact).ID)
+                        ' The contact to e-mail is taken from the current row of the grid that
+                        ' raised the click, and is looked up again by its ID. Rows of other
+                        ' types open a mailto link instead.
+                        alContact = Contacts.GetContactByGuid(HostFramework, CType(sender.GetRow(sender.Row).DataRow, Act.Framework.Contacts.Contact).ID)
 
                         HostApplication.UIEmailManager.CreateEmailForContactList(HostFramework.Contacts.GetContactAsContactList(alContact))
                     Else
@@ -1440,7 +1442,7 @@ Namespace CustomControls
                 If LayoutFileNameandPath_Opportunities.Length > 248 Then Exit Sub
 
 
-                If LayoutFileNameandPath_Users Is Nothing Then LayoutFileNameandPath_Users = PreferencesNetwork.PreferenceFolderShared & EntityName & ".User.AttachedList"
+                If LayoutFileNameandPath_Users Is Nothing Then LayoutFileNameandPath_Users = PreferencesNetwork.PreferenceFolderShared & EntityName & ".Users.AttachedList"
                 If LayoutFileNameandPath_Users.Length > 248 Then Exit Sub
 
                 If LayoutFileNameandPath_UsersContacts Is Nothing Then LayoutFileNameandPath_UsersContacts = PreferencesNetwork.PreferenceFolderShared & EntityName & ".UsersContacts.AttachedList"
@@ -1506,65 +1508,65 @@ Namespace CustomControls
                 LayoutFileNameandPath_UsersContacts = lct & EntityName & ".UsersContacts.AttachedList"
 
                 ' Each layout is loaded on its own. A missing file is skipped and an unreadable
-                ' one is ignored, so that grid keeps its current layout and the others still load.
+                ' one is logged, so that grid keeps its current layout and the others still load.
                 If File.Exists(LayoutFileNameandPath_Contacts) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_Contacts, FileMode.Open)
-                        GridEX_Contacts.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_Contacts, FileMode.Open)
+                            GridEX_Contacts.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Contacts")
                     End Try
                 End If
 
                 If File.Exists(LayoutFileNameandPath_Companies) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_Companies, FileMode.Open)
-                        GridEX_Companies.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_Companies, FileMode.Open)
+                            GridEX_Companies.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Companies")
                     End Try
                 End If
 
                 If File.Exists(LayoutFileNameandPath_Groups) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_Groups, FileMode.Open)
-                        GridEX_Groups.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_Groups, FileMode.Open)
+                            GridEX_Groups.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Groups")
                     End Try
                 End If
 
                 If File.Exists(LayoutFileNameandPath_Opportunities) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_Opportunities, FileMode.Open)
-                        GridEX_opps.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_Opportunities, FileMode.Open)
+                            GridEX_opps.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Opportunities")
                     End Try
                 End If
 
 
                 If File.Exists(LayoutFileNameandPath_Users) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_Users, FileMode.Open)
-                        GridEX_Users.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_Users, FileMode.Open)
+                            GridEX_Users.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.Users")
                     End Try
                 End If
 
                 If File.Exists(LayoutFileNameandPath_UsersContacts) Then
                     Try
-                        Dim stream As FileStream = New FileStream(LayoutFileNameandPath_UsersContacts, FileMode.Open)
-                        GridEX_UsersContacts.LoadLayoutFile(stream)
-                        stream.Close()
+                        Using stream As FileStream = New FileStream(LayoutFileNameandPath_UsersContacts, FileMode.Open)
+                            GridEX_UsersContacts.LoadLayoutFile(stream)
+                        End Using
                     Catch ex As Exception
-
+                        LogError.Write(ex, "LoadLayouFiles.UsersContacts")
                     End Try
                 End If
 
