@@ -269,6 +269,7 @@ Namespace CustomControls
         Return Me._EntityBindingSource
       End Get
       Set(ByVal value As System.Windows.Forms.BindingSource)
+        If Not Me._EntityBindingSource Is Nothing Then RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
         Me._EntityBindingSource = value
         If Not value Is Nothing Then
 
@@ -362,6 +363,7 @@ Namespace CustomControls
       End Get
       Set(ByVal value As CustomEntityFieldDescriptor)
         Me._ACTFieldDescriptor = value
+        If Me._ACTFieldDescriptor Is Nothing Then Exit Property
         ' Currency and float map to ValueDecimal and integer to ValueNumber. Other field types
         ' keep the current ValueMember.
         Select Case CType(ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType
@@ -513,7 +515,7 @@ Namespace CustomControls
         e.Graphics.DrawImage(Me.imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
       End If
 
-      If Not Me.Enabled Then
+      If Not Me.isVisible Then
         e.Graphics.DrawImage(Me.imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
       End If
 

@@ -443,7 +443,7 @@ Public Class DropDownListTabGallanex
 
     Protected Sub MyPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
         If Not Enabled Then e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
-        If Not Enabled Then e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
+        If Not isVisible Then e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
     End Sub
 
     ''' <summary>

@@ -491,7 +491,7 @@ Public Class PictureBoxGallanex
         If Not Me.Enabled Then
             e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
         End If
-        If Not Me.Enabled Then
+        If Not Me.isVisible Then
             e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
         End If
     End Sub
