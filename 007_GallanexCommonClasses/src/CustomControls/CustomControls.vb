@@ -169,7 +169,7 @@ Namespace CustomControls
     ''' Separate from the Friend PictureGallanex in Gallanex.Common.Classes; this one adds nothing to
     ''' PictureBox.
     ''' </summary>
-    <ToolboxBitmap(GetType(System.Windows.Forms.Label))> Public Class PictureGallanex : Inherits Windows.Forms.PictureBox
+    <ToolboxBitmap(GetType(System.Windows.Forms.PictureBox))> Public Class PictureGallanex : Inherits Windows.Forms.PictureBox
         Public Sub New()
             MyBase.New()
         End Sub
