@@ -149,10 +149,8 @@ Public Class LabelGallanex
         System.ComponentModel.Browsable(True)> _
     Public Property LabelText() As String
         Get
-            ' On the first read with no explicit value, Text is copied and cached. After that,
-            ' changes made directly to Text no longer show here; setting LabelText keeps both in
-            ' step.
-            If _label = String.Empty Then _label = MyBase.Text
+            ' The cached value follows Text, so changes made directly to Text show here too.
+            If _label <> MyBase.Text Then _label = MyBase.Text
             Return _label
         End Get
         Set(ByVal value As String)

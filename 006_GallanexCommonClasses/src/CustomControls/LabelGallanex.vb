@@ -30,16 +30,14 @@ Public Class LabelGallanex
     System.ComponentModel.Category("Custom")> _
     Public Property LabelText() As String
         Get
-            ' While no caption has been stored, this falls back to the base Text and caches it.
-            ' Once it is cached, changes made through Text alone are not seen here.
-            If _label = String.Empty Then
+            ' The cached caption follows the base Text, so changes made through Text are seen here.
+            If _label <> MyBase.Text Then
                 _label = MyBase.Text
             End If
             Return _label
         End Get
         Set(value As String)
-            ' Keeps the cached caption and the base Text in step. An empty value makes the getter
-            ' fall back to Text again.
+            ' Keeps the cached caption and the base Text in step.
             _label = value
             MyBase.Text = value
         End Set

@@ -28,14 +28,14 @@ Namespace CustomControls
 
 
         ''' <summary>
-        ''' An empty backing value falls back to the base Text and caches it. After that, later
-        ''' changes to Text are not seen here. For example, if Text is "Name" at the first read,
-        ''' this returns "Name", and it still returns "Name" after Text is set to "Title".
+        ''' The backing value is refreshed from the base Text whenever they differ, so later
+        ''' changes to Text are seen here. For example, if Text is "Name" at the first read,
+        ''' this returns "Name", and it returns "Title" after Text is set to "Title".
         ''' </summary>
         <BrowsableAttribute(True), CategoryAttribute("Custom")> _
       Public Property LabelText() As String
             Get
-                If _label = String.Empty Then
+                If _label <> MyBase.Text Then
                     _label = MyBase.Text
                 End If
                 Return _label

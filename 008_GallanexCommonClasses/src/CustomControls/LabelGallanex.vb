@@ -20,9 +20,8 @@ Public Class LabelGallanex : Inherits System.Windows.Forms.Label
     <System.ComponentModel.Browsable(True), System.ComponentModel.Category("Custom")> _
    Public Property LabelText() As String
         Get
-            ' The first read with no caption stored copies the current Text and keeps it, so later
-            ' Text changes are not reflected here. Setting "" makes the next read copy Text again.
-            If (_label = String.Empty) Then _label = Me.Text
+            ' Each read copies the current Text when it differs, so Text changes are reflected here.
+            If (_label <> Me.Text) Then _label = Me.Text
             Return _label
         End Get
         Set(ByVal value As String)
