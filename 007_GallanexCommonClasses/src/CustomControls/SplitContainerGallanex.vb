@@ -52,6 +52,7 @@ Namespace CustomControls
         ''' this designer.
         ''' </summary>
         Protected Overrides Sub PreFilterProperties(ByVal properties As IDictionary)
+            MyBase.PreFilterProperties(properties)
             properties.Remove("IsCollapsed")
             properties.Remove("BorderStyle")
             properties.Remove("Size")
