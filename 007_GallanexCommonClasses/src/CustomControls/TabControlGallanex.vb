@@ -149,7 +149,7 @@ Namespace CustomControls
                 End If
 
             Catch ex As Exception
-
+                System.Diagnostics.Trace.TraceError(ex.ToString())
             End Try
         End Sub
 
