@@ -52,9 +52,10 @@ Namespace CustomControls
             End Get
             Set(ByVal value As Boolean)
                 Me._isEnabled = value
-                If value = False Then
-                    ' Reads the parent's color, so the control must already have a parent when
-                    ' this is set to False.
+                If value = False AndAlso Me.Parent Is Nothing Then
+                    ' Without a parent yet, the color follows the parent once one is set.
+                    Me.ResetBackColor()
+                ElseIf value = False Then
                     Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White

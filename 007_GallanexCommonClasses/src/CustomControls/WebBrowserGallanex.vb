@@ -80,9 +80,11 @@ Public Class WebBrowserGallanex
         End Get
         Set(ByVal value As Boolean)
             _isEnabled = value
-            ' Reads Parent, so setting False before the control has a parent throws
-            ' NullReferenceException. True always resets to white.
-            If (Not value) Then
+            ' False takes the parent's colour, or follows the parent once one is set.
+            ' True always resets to white.
+            If (Not value) AndAlso Me.Parent Is Nothing Then
+                Me.ResetBackColor()
+            ElseIf (Not value) Then
                 Me.BackColor = Me.Parent.BackColor
 
             Else

@@ -95,9 +95,12 @@ Public Class WebBrowserGallanex 'this wraps the original windows control.
         End Get
         Set(value As Boolean)
             Me._isEnabled = value
-            ' Requires Parent to be set, otherwise this throws. The parent's colour is copied
-            ' once, so later changes to it are not followed. Enabled itself is never changed.
-            If value = False Then
+            ' With a parent, its colour is copied once, so later changes to it are not followed;
+            ' without one, the colour follows the parent once one is set. Enabled itself is never
+            ' changed.
+            If value = False AndAlso Me.Parent Is Nothing Then
+                Me.ResetBackColor()
+            ElseIf value = False Then
                 Me.BackColor = Me.Parent.BackColor 'only way to do this
             Else
                 Me.BackColor = Color.White
