@@ -59,7 +59,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.BrowsableAttribute(False)> _
         Public Property Size() As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Microsoft.VisualBasic.Strings.Replace(Style("Width"), "px", "") & ", " & Microsoft.VisualBasic.Strings.Replace(Style("Height"), "px", "")
             End Get
             Set(ByVal value As String)
                 ' Expects "width, height". The text before the first comma becomes the width and
@@ -88,7 +88,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.BrowsableAttribute(False)> _
         Public Property Font() As String
             Get
-                Return Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fontToUse As System.Drawing.Font
@@ -97,6 +97,7 @@ Namespace CustomControlsWeb
                 ' The string is parsed with the current UI culture, so the list separator and
                 ' decimal mark in it must follow that culture.
                 fontToUse = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+                ViewState("Font") = value
                 Style("font-family") = fontToUse.Name
                 Style("font-size") = fontToUse.Size.ToString & "pt"
                 If fontToUse.Bold Then Style("font-weight") = "700"
@@ -169,6 +170,9 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As Windows.Forms.BindingSource)
+                If _EntityBindingSource IsNot Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
                 If value IsNot Nothing Then
                     ' Removing before adding keeps a single subscription when the same source is
@@ -374,6 +378,9 @@ Namespace CustomControlsWeb
                 ' other records reuse the first list.
                 If Me.DataSource Is Nothing Then
                     Me.DataSource = HostFramework.Users.Users
+                    Me.DataTextField = "DisplayName"
+                    Me.DataValueField = "ID"
+                    Me.DataBind()
                 End If
                 If EntityManager Is Nothing Then
                     ' This is raised after the data source is filled. The outer handler logs it,
@@ -391,17 +398,21 @@ Namespace CustomControlsWeb
                     Select Case ACTField
                         Case "Record Creator"
                             Me.Enabled = False
-                            For Each currentUser As User In Me.Items
+                            Me.ClearSelection()
+                            For Each currentUser As User In DirectCast(Me.DataSource, System.Collections.IEnumerable)
                                 ' Creator and last editor are matched by display name, while
                                 ' record manager below is matched by user ID.
                                 If currentUser.DisplayName = DirectCast(EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
+                                    Me.SelectedValue = currentUser.ID.ToString
                                     Exit For
                                 End If
                             Next
                         Case "Last Edited By"
                             Me.Enabled = False
-                            For Each currentUser As User In Me.Items
+                            Me.ClearSelection()
+                            For Each currentUser As User In DirectCast(Me.DataSource, System.Collections.IEnumerable)
                                 If currentUser.DisplayName = DirectCast(EntityBindingSource.Current, CustomSubEntityGallanex).LastEditor Then
+                                    Me.SelectedValue = currentUser.ID.ToString
                                     Exit For
                                 End If
                             Next
@@ -412,8 +423,10 @@ Namespace CustomControlsWeb
                             ' that change does not reach it as a user edit. Removing it first also
                             ' leaves exactly one subscription after repeated refreshes.
                             RemoveHandler Me.SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
-                            For Each currentUser As User In Me.Items
+                            Me.ClearSelection()
+                            For Each currentUser As User In DirectCast(Me.DataSource, System.Collections.IEnumerable)
                                 If currentUser.ID = DirectCast(EntityBindingSource.Current, CustomSubEntityGallanex).RecordManagerID Then
+                                    Me.SelectedValue = currentUser.ID.ToString
                                     Exit For
                                 End If
                             Next
@@ -751,7 +764,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.BrowsableAttribute(False)> _
         Public Property Size() As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Microsoft.VisualBasic.Strings.Replace(Style("Width"), "px", "") & ", " & Microsoft.VisualBasic.Strings.Replace(Style("Height"), "px", "")
             End Get
             Set(ByVal value As String)
                 ' Uses the same "width, height" split as the drop-down, so "150, 22" gives Width
@@ -777,7 +790,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.BrowsableAttribute(False)> _
         Public Property Font() As String
             Get
-                Return Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fontToUse As System.Drawing.Font
@@ -786,6 +799,7 @@ Namespace CustomControlsWeb
                 ' Parsed with the current UI culture, so the separators in the string must follow
                 ' that culture.
                 fontToUse = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+                ViewState("Font") = value
                 Style("font-family") = fontToUse.Name
                 Style("font-size") = fontToUse.Size.ToString & "pt"
                 If fontToUse.Bold Then Style("font-weight") = "700"

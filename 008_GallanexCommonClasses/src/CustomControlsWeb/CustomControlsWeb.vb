@@ -45,8 +45,9 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Shadows Property Size() As String
             Get
-                ' Returns the height first, then the width, for example "30px, 200px".
-                Return MyBase.Style.Item("Height") & ", " & MyBase.Style.Item("Width")
+                ' Returns the width first, then the height, without the unit, for example
+                ' "200, 30", the same form the setter reads.
+                Return Microsoft.VisualBasic.Strings.Replace(MyBase.Style.Item("Width"), "px", "") & ", " & Microsoft.VisualBasic.Strings.Replace(MyBase.Style.Item("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 ' The setter expects "width, height", for example "200, 30", which gives Width
@@ -73,7 +74,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Shadows Property Font() As String
             Get
-                Return MyBase.Style.Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal Value As String)
                 Dim cvt As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
@@ -82,6 +83,7 @@ Namespace CustomControlsWeb
                 ' separators follow that culture, for example "Arial, 9pt, style=Bold" under
                 ' en-US.
                 aFont = cvt.ConvertFromString(Nothing, CultureInfo.CurrentUICulture, Value)
+                ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
                 MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
                 If aFont.Bold Then MyBase.Style.Item("font-weight") = "700"
@@ -158,6 +160,9 @@ Namespace CustomControlsWeb
                 ' Removing before adding keeps a single subscription when the same source is
                 ' assigned more than once. RemoveHandler does nothing if the handler is not
                 ' attached.
+                If _EntityBindingSource IsNot Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = Value
                 If Value IsNot Nothing Then
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
@@ -361,6 +366,9 @@ Namespace CustomControlsWeb
                     ' HostFramework must be set before the first refresh. Otherwise this throws
                     ' and the outer Catch logs it.
                     MyBase.DataSource = HostFramework.Users.Users
+                    MyBase.DataTextField = "DisplayName"
+                    MyBase.DataValueField = "ID"
+                    MyBase.DataBind()
                 End If
                 If EntityManager Is Nothing Then
                     ' With no manager, an empty ACTField is accepted silently. Any other field
@@ -384,15 +392,19 @@ Namespace CustomControlsWeb
                             ' against the user's DisplayName.
                             Case "Record Creator"
                                 Me.Enabled = False
-                                For Each MyUser As Act.Framework.Users.User In Me.Items
+                                Me.ClearSelection()
+                                For Each MyUser As Act.Framework.Users.User In CType(MyBase.DataSource, System.Collections.IEnumerable)
                                     If MyUser.DisplayName = CType(EntityBindingSource.Current, CustomSubEntityGallanex).RecordCreator Then
+                                        Me.SelectedValue = MyUser.ID.ToString
                                         Exit For
                                     End If
                                 Next
                             Case "Last Edited By"
                                 Me.Enabled = False
-                                For Each MyUser As Act.Framework.Users.User In Me.Items
+                                Me.ClearSelection()
+                                For Each MyUser As Act.Framework.Users.User In CType(MyBase.DataSource, System.Collections.IEnumerable)
                                     If MyUser.DisplayName = CType(EntityBindingSource.Current, CustomSubEntityGallanex).LastEditor Then
+                                        Me.SelectedValue = MyUser.ID.ToString
                                         Exit For
                                     End If
                                 Next
@@ -404,8 +416,10 @@ Namespace CustomControlsWeb
                                 ' reattached afterwards. Removing before adding leaves at most one
                                 ' subscription however often this runs.
                                 RemoveHandler SelectedIndexChanged, AddressOf Me_SelectedIndexChanged
-                                For Each MyUser As Act.Framework.Users.User In Me.Items
+                                Me.ClearSelection()
+                                For Each MyUser As Act.Framework.Users.User In CType(MyBase.DataSource, System.Collections.IEnumerable)
                                     If MyUser.ID = CType(EntityBindingSource.Current, CustomSubEntityGallanex).RecordManagerID Then
+                                        Me.SelectedValue = MyUser.ID.ToString
                                         Exit For
                                     End If
                                 Next
@@ -735,7 +749,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Shadows Property Size() As String
             Get
-                Return MyBase.Style.Item("Height") & ", " & MyBase.Style.Item("Width")
+                Return Microsoft.VisualBasic.Strings.Replace(MyBase.Style.Item("Width"), "px", "") & ", " & Microsoft.VisualBasic.Strings.Replace(MyBase.Style.Item("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 ' Same "width, height" format as ACTUsersDropDown.Size. A comma is required.
@@ -757,12 +771,13 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Shadows Property Font() As String
             Get
-                Return MyBase.Style.Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal Value As String)
                 Dim cvt As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 Dim aFont As System.Drawing.Font
                 aFont = cvt.ConvertFromString(Nothing, CultureInfo.CurrentUICulture, Value)
+                ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
                 MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
                 If aFont.Bold Then MyBase.Style.Item("font-weight") = "700"
