@@ -123,6 +123,10 @@ Namespace CustomControlsWeb
 			Me.TabIndex = CShort(999)
 		End Sub
 
+		Protected Overrides Function CreateControlCollection() As System.Web.UI.ControlCollection
+			Return New System.Web.UI.ControlCollection(Me)
+		End Function
+
 		Private Sub SetVisibleControls()
 			Enabled = True
 		End Sub
@@ -275,6 +279,9 @@ Namespace CustomControlsWeb
 				Return _EntityBindingSource
 			End Get
 			Set(value As System.Windows.Forms.BindingSource)
+				If _EntityBindingSource IsNot Nothing Then
+					RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+				End If
 				_EntityBindingSource = value
 				If value IsNot Nothing Then
 					' Removing before adding keeps exactly one CurrentItemChanged subscription

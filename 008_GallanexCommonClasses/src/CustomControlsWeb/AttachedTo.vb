@@ -138,6 +138,10 @@ TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTContactTableFiel
         Me.TabIndex = 999
     End Sub
 
+    Protected Overrides Function CreateControlCollection() As System.Web.UI.ControlCollection
+        Return New System.Web.UI.ControlCollection(Me)
+    End Function
+
     Private Sub SetVisibleControls()
         Me.Enabled = True
 
@@ -266,6 +270,9 @@ TypeConverter(GetType(Gallanex.Common.Classes.CustomControls.ACTContactTableFiel
             Return Me._EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
+            End If
             _EntityBindingSource = value
             If Not value Is Nothing Then
                 ' Removing the handler before adding it keeps it attached once when the same
