@@ -153,12 +153,12 @@ Public Class ButtonDynamicGallanex
         <Browsable(True)> _
           Public Property Tooltip() As String
             Get
-                ' This hides ButtonGallanex.Tooltip. A value written through a ButtonGallanex
-                ' reference goes to the base _tooltip and is not seen here.
-                Return _tooltip
+                ' This hides ButtonGallanex.Tooltip and passes through to it, so a value written
+                ' through a ButtonGallanex reference is seen here as well.
+                Return MyBase.Tooltip
             End Get
             Set(ByVal Value As String)
-                _tooltip = Value
+                MyBase.Tooltip = Value
             End Set
         End Property
 
