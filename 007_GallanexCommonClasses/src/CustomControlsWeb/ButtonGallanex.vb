@@ -51,9 +51,10 @@ Public Class ButtonGallanex
                 Return _tooltip
             End Get
             Set(ByVal Value As String)
-                ' This hides WebControl.ToolTip regardless of case, so the base ToolTip is left
-                ' unchanged.
+                ' This hides WebControl.ToolTip regardless of case, so the value is passed on to
+                ' the base ToolTip.
                 _tooltip = Value
+                MyBase.ToolTip = Value
             End Set
         End Property
     End Class

@@ -131,6 +131,7 @@ Public Class ColorButtonGallanex
         End Get
         Set(ByVal value As String)
             _tooltip = value
+            MyBase.ToolTip = value
         End Set
     End Property
 
