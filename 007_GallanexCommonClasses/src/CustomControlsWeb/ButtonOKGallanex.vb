@@ -8,8 +8,8 @@ Public Class ButtonOKGallanex
         Inherits ButtonGallanex
 
         Public Sub New()
-            ' Fixed at 100 by 30 pixels. On a web button the ampersand is shown as plain text.
-            Me.Text = "&OK"
+            ' Fixed at 100 by 30 pixels. No ampersand: a web button would show it as plain text.
+            Me.Text = "OK"
             Me.Width = 100
             Me.Height = 30
         End Sub
