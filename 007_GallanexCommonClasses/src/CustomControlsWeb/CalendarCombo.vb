@@ -302,17 +302,17 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                ' Returns height first, then width, each with its unit, for example "300px,
-                ' 120px".
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                ' Returns width first, then height, each with its unit, for example "120px,
+                ' 300px".
+                Return Style.Item("Width") & ", " & Style.Item("Height")
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
                 ' Input is "width, height". For example "120, 300" gives Width 120px and Height
                 ' 300px. Without a comma, Height already holds the whole text plus px when this
                 ' line throws ArgumentOutOfRangeException.
-                Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Width") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 
@@ -324,11 +324,11 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
                 ' Input is "left, top". For example "120, 300" gives Left 120px and Top 300px.
                 ' Without a comma, Top is already set to the whole text plus px before this line
                 ' throws ArgumentOutOfRangeException.
-                Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Left") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 
@@ -363,12 +363,12 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                Return Style.Item("Width") & ", " & Style.Item("Height")
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Width") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 
@@ -379,8 +379,8 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Left") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 
@@ -397,25 +397,31 @@ Namespace CustomControlsWeb
                 ' gives family Arial, size 10pt, weight 700 and style italic.
                 fontObj = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), Font)
                 Style("font-family") = fontObj.Name
-                ' Single.ToString uses the current culture, so a size of 10.5 can come out as
-                ' "10,5pt" where the comma is the decimal mark.
-                Style("font-size") = (fontObj.Size.ToString & "pt")
-                ' Style entries are only added, never removed. Assigning a plain font after a bold
-                ' one leaves font-weight at 700, and the same holds for italic and
+                ' The size is written with the invariant culture, so a size of 10.5 comes out as
+                ' "10.5pt".
+                Style("font-size") = (fontObj.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt")
+                ' Entries for attributes the font lacks are removed. Assigning a plain font after
+                ' a bold one clears font-weight, and the same holds for italic and
                 ' text-decoration.
                 If fontObj.Bold Then
                     Style("font-weight") = "700"
+                Else
+                    Style.Remove("font-weight")
                 End If
                 If fontObj.Italic Then
                     Style("font-style") = "italic"
+                Else
+                    Style.Remove("font-style")
                 End If
                 If fontObj.Underline Then
                     Style("text-decoration") = "underline"
+                Else
+                    Style.Remove("text-decoration")
                 End If
-                ' Strikeout writes the same text-decoration entry after underline, so a font with
-                ' both ends up only line-through.
+                ' Strikeout appends to the same text-decoration entry after underline, so a font
+                ' with both gets both.
                 If fontObj.Strikeout Then
-                    Style("text-decoration") = "line-through"
+                    Style("text-decoration") = (Style("text-decoration") & " line-through").Trim
                 End If
             End Set
         End Property

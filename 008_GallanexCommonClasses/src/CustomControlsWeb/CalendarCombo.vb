@@ -350,14 +350,14 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Property [Size]() As String
             Get
-                Return Me.Style.Item("Height") + ", " + Me.Style.Item("Width")
+                Return Me.Style.Item("Width") + ", " + Me.Style.Item("Height")
             End Get
             Set(ByVal Value As String)
-                ' Expects "width, height" with no space before the comma: "120, 24" gives Width
-                ' 120px and Height 24px. Without a comma, Height gets the whole string and the
+                ' Expects "width, height", with or without px: "120, 24" gives Width 120px and
+                ' Height 24px. Without a comma, Height gets the whole string and the
                 ' Width line then throws ArgumentOutOfRangeException.
-                Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-                Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+                Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
             End Set
         End Property
 
@@ -369,8 +369,8 @@ Namespace CustomControlsWeb
             Set(ByVal Value As String)
                 ' Expects "left, top": "10, 20" gives Left 10px and Top 20px. It has the same
                 ' comma rule and partial-update-then-throw behaviour as Size.
-                Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-                Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+                Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
             End Set
         End Property
 

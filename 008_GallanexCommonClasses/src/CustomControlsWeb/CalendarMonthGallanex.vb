@@ -17,13 +17,13 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
             Public Property [Size]() As String
             Get
-                Return Me.Style.Item("Height") + ", " + Me.Style.Item("Width")
+                Return Me.Style.Item("Width") + ", " + Me.Style.Item("Height")
             End Get
             Set(ByVal Value As String)
                 ' Same "width, height" parsing as CalendarCombo.Size. Height is written before
                 ' Width, so input without a comma updates Height and then throws.
-                Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-                Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+                Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
             End Set
         End Property
 
@@ -33,8 +33,8 @@ Namespace CustomControlsWeb
                 Return Me.Style.Item("Left") + ", " + Me.Style.Item("Top")
             End Get
             Set(ByVal Value As String)
-                Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-                Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+                Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
             End Set
         End Property
 
@@ -54,26 +54,32 @@ Namespace CustomControlsWeb
                 font1 = DirectCast(cvt.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
                 Me.Style.Item("font-family") = font1.Name
-                Me.Style.Item("font-size") = font1.Size.ToString + "pt"
-                ' Style flags that are off add nothing. Any font-weight, font-style or
-                ' text-decoration set by an earlier call stays in place.
+                Me.Style.Item("font-size") = font1.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
+                ' Style flags that are off remove their entry, so nothing set by an earlier call
+                ' stays in place.
                 If font1.Bold Then
                     Me.Style.Item("font-weight") = "700"
+                Else
+                    Me.Style.Remove("font-weight")
                 End If
 
                 If font1.Italic Then
 
                     Me.Style.Item("font-style") = "italic"
+                Else
+                    Me.Style.Remove("font-style")
                 End If
 
                 If font1.Underline Then
 
                     Me.Style.Item("text-decoration") = "underline"
+                Else
+                    Me.Style.Remove("text-decoration")
                 End If
 
-                ' Runs after the underline check, so a font with both gets only line-through.
+                ' Runs after the underline check and adds to it, so a font with both gets both.
                 If font1.Strikeout Then
-                    Me.Style.Item("text-decoration") = "line-through"
+                    Me.Style.Item("text-decoration") = (Me.Style.Item("text-decoration") + " line-through").Trim
                 End If
             End Set
         End Property
