@@ -46,16 +46,15 @@ Public Class DropDownListLookupGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Property Size() As String
         Get
-            ' Returns "Height, Width", while the setter reads the same string as width first and
-            ' height second.
-            Return Me.Style("Height") + ", " + Me.Style("Width")
+            ' Returns "Width, Height", the same order the setter reads.
+            Return Me.Style("Width") + ", " + Me.Style("Height")
         End Get
         Set(ByVal value As String)
-            ' Input is "width, height". For example, "200, 30" gives Width "200px" and Height
-            ' "30px". Only the height part is trimmed. The value must contain a comma: without
-            ' one, Height takes the whole string and the next line throws.
-            Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim + "px"
-            Me.Style("Width") = value.Substring(0, value.IndexOf(",")) + "px"
+            ' Input is "width, height", with or without px. For example, "200, 30" gives Width
+            ' "200px" and Height "30px". The value must contain a comma: without one, Height
+            ' takes the whole string and the next line throws.
+            Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+            Me.Style("Width") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") + "px"
         End Set
     End Property
 
@@ -68,8 +67,8 @@ Public Class DropDownListLookupGallanex
         Set(ByVal value As String)
             ' Input is "left, top". For example, "10, 20" gives Left "10px" and Top "20px". A
             ' value without a comma fails the same way as Size.
-            Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim + "px"
-            Me.Style("Left") = value.Substring(0, value.IndexOf(",")) + "px"
+            Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+            Me.Style("Left") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") + "px"
         End Set
     End Property
 
@@ -86,17 +85,16 @@ Public Class DropDownListLookupGallanex
             fontDes = CType(fontConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
             Me.Style("font-family") = fontDes.Name
-            ' Single.ToString uses the current culture, so 8.25 may render as "8,25pt" where the
-            ' decimal mark is a comma.
-            Me.Style("font-size") = fontDes.Size.ToString() & "pt"
-            ' Style keys are only ever set here, never removed. A bold font assigned earlier stays
-            ' bold after a regular font is assigned.
-            If fontDes.Bold Then Me.Style("font-weight") = "700"
-            If fontDes.Italic Then Me.Style("font-style") = "italic"
-            If fontDes.Underline Then Me.Style("text-decoration") = "underline"
-            ' Shares the text-decoration key with underline, so a font with both flags ends up as
-            ' line-through only.
-            If fontDes.Strikeout Then Me.Style("text-decoration") = "line-through"
+            ' Formatted with the invariant culture, so the decimal mark is always a period.
+            Me.Style("font-size") = fontDes.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            ' Each style key is set or removed on every assignment, so no earlier value is kept.
+            If fontDes.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+            If fontDes.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+            Dim decoration As String = String.Empty
+            If fontDes.Underline Then decoration = "underline"
+            ' Shares the text-decoration key with underline, so both flags are combined.
+            If fontDes.Strikeout Then decoration = (decoration & " line-through").Trim()
+            If decoration <> String.Empty Then Me.Style("text-decoration") = decoration Else Me.Style.Remove("text-decoration")
         End Set
     End Property
 
@@ -176,7 +174,13 @@ Public Class DropDownListLookupGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not (_EntityBindingSource Is Nothing) Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
+            If Not Me.DesignMode AndAlso Not (value Is Nothing) Then
+                AddHandler value.CurrentItemChanged, AddressOf EntityChanged
+            End If
         End Set
     End Property
     <System.ComponentModel.Browsable(False)> _
@@ -461,7 +465,7 @@ Public Class DropDownListLookupGallanex
         Dim actTabControl As CustomControls.TabControlGallanex = Nothing
         Try
             If Not (actTabControl Is Nothing) Then
-                If TabControlShowTabs = "FALSE" Then
+                If String.Compare(TabControlShowTabs, "FALSE", True) = 0 Then
                     actTabControl.ShowTabs = False
                 Else
                     actTabControl.ShowTabs = True

@@ -63,15 +63,15 @@ Public Class DropDownListLookupGallanex
         Get
             ' The getter returns the stored style strings, which already carry the "px" suffix
             ' added by the setter.
-            Return Me.Style.Item("Height") + ", " + Me.Style.Item("Width")
+            Return Me.Style.Item("Width") + ", " + Me.Style.Item("Height")
   End Get
         Set(ByVal Value As String)
 
-            ' The input is "width, height": "200, 24" sets Width to 200px and Height to 24px. A
-            ' value with no comma throws ArgumentOutOfRangeException from Substring(0, -1).
-            Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-            ' The width part is not trimmed, so a space before the comma stays in the style value.
-            Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")) + "px"
+            ' The input is "width, height", with or without px: "200, 24" sets Width to 200px and
+            ' Height to 24px. A value with no comma throws ArgumentOutOfRangeException from
+            ' Substring(0, -1).
+            Me.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+            Me.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
 
         End Set
   End Property
@@ -83,8 +83,8 @@ Public Class DropDownListLookupGallanex
         End Get
         Set(ByVal Value As String)
 
-            Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim + "px"
-            Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) + "px"
+            Me.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") + "px"
+            Me.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") + "px"
 
         End Set
   End Property
@@ -106,25 +106,29 @@ Public Class DropDownListLookupGallanex
             tc = System.ComponentModel.TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
             newfont = CType(tc.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value), System.Drawing.Font)
             Me.Style.Item("font-family") = newfont.Name
-            ' The size keeps the converter's unit and is emitted in points, so "Arial, 9pt"
-            ' becomes font-size 9pt.
-            Me.Style.Item("font-size") = newfont.Size.ToString + "pt"
+            ' The size keeps the converter's unit and is emitted in points with the invariant
+            ' culture, so "Arial, 9pt" becomes font-size 9pt.
+            Me.Style.Item("font-size") = newfont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
 
-            ' Plain styles add nothing, so weight, style and decoration set by an earlier call
-            ' remain.
+            ' Plain styles remove their entry, so nothing set by an earlier call remains.
             If newfont.Bold Then
                 Me.Style.Item("font-weight") = "700"
+            Else
+                Me.Style.Remove("font-weight")
             End If
             If newfont.Italic Then
                 Me.Style.Item("font-style") = "italic"
+            Else
+                Me.Style.Remove("font-style")
             End If
             If newfont.Underline Then
                 Me.Style.Item("text-decoration") = "underline"
+            Else
+                Me.Style.Remove("text-decoration")
             End If
             If newfont.Strikeout Then
-                ' This is assigned after underline, so a font with both styles renders with
-                ' line-through only.
-                Me.Style.Item("text-decoration") = "line-through"
+                ' This is added after underline, so a font with both styles renders both.
+                Me.Style.Item("text-decoration") = (Me.Style.Item("text-decoration") + " line-through").Trim
             End If
 
         End Set
@@ -204,7 +208,9 @@ Public Property EntityBindingSource() As BindingSource
             Return _EntityBindingSource
 		End Get
 		Set(ByVal value As BindingSource)
+			If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
 			_EntityBindingSource = value
+			If Not DesignMode AndAlso Not value Is Nothing Then AddHandler value.CurrentItemChanged, AddressOf EntityChanged
 		End Set
 	End Property
 
@@ -455,7 +461,7 @@ Public Property FieldDescriptor() As Act.Framework.CustomEntities.CustomEntityFi
             Dim td As Gallanex.Common.Classes.CustomControls.TabControlGallanex = Nothing
 
             If Not td Is Nothing Then
-                If TabControlShowTabs = "FALSE" Then
+                If String.Compare(TabControlShowTabs, "FALSE", True) = 0 Then
                     td.ShowTabs = False
                 Else
                     td.ShowTabs = True
