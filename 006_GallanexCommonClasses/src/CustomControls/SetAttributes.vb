@@ -347,8 +347,11 @@ setValue:
                                 CType(sender, ComboBoxGallanex).DecimalDigits = CType(att, Act.Framework.MutableEntities.DecimalPrecisionAttribute).Right
                             End If
                         End If
-                    ' Both attribute names share one branch and are read as StringSizeAttribute.
-                    Case "StringSizeAttribute".ToUpper, "LengthAttribute".ToUpper
+                    Case "LengthAttribute".ToUpper
+                        If TypeDescriptor.GetProperties(sender)("MaxLength") IsNot Nothing Then
+                            sender.MaxLength = CType(att, Act.Framework.Database.LengthAttribute).Length
+                        End If
+                    Case "StringSizeAttribute".ToUpper
                         If TypeDescriptor.GetProperties(sender)("MaxLength") IsNot Nothing Then
                             sender.MaxLength = CType(att, Act.Framework.MutableEntities.StringSizeAttribute).Size
                             ' TextBoxGallanex also receives the size through SetMaxLength, in

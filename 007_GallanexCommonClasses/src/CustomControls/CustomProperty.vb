@@ -225,7 +225,11 @@ Namespace CustomControls
                         Case "StringSizeAttribute".ToUpper, "LengthAttribute".ToUpper
                             If Not System.ComponentModel.TypeDescriptor.GetProperties(sender)("MaxLength") Is Nothing Then
 
-                                sender.MaxLength = DirectCast(fieldAttribute, StringSizeAttribute).Size
+                                If TypeOf fieldAttribute Is Act.Framework.Database.LengthAttribute Then
+                                    sender.MaxLength = DirectCast(fieldAttribute, Act.Framework.Database.LengthAttribute).Length
+                                Else
+                                    sender.MaxLength = DirectCast(fieldAttribute, StringSizeAttribute).Size
+                                End If
 
                             End If
 
