@@ -423,6 +423,7 @@ Public Class usrDateTimePickerRange
 
     Private Sub cboEndTime_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
+            If cboEndTime.SelectedItem Is Nothing Then Exit Sub
             EndDateTime = EndDateTime.Date.AddMinutes(cboEndTime.SelectedValue)
             SetValues()
             UpdateDuration()
@@ -443,6 +444,7 @@ Public Class usrDateTimePickerRange
 
     Private Sub cboEndTime_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
+            If cboEndTime.SelectedItem Is Nothing Then Exit Sub
             EndDateTime = EndDateTime.Date.AddMinutes(cboEndTime.SelectedValue)
             SetValues()
             UpdateDuration()
