@@ -633,7 +633,7 @@ Public Class frmOppToCustomTable
                 ' Make pairs of entries that tie a field in a child tables with an orid
                 Dim _pair() As String = Strings.Split(s, ":")
                 ' Set up an entry for each child table and it's orids
-                If _pair(1) = "" Then
+                If _pair.Length < 2 OrElse _pair(1) = "" Then
                 Else
 
                     cef = CustomSubEntity.GetFieldDescriptorByANYString(_pair(1), EntityOppManager)
@@ -642,7 +642,9 @@ Public Class frmOppToCustomTable
 
                     ' A value is copied only when both fields have the same field type; a mismatch
                     ' is written to OppToTableLog.txt and that field is left unset.
-                    If cef.ACTFieldType = mef.ACTFieldType Then
+                    If cef Is Nothing OrElse mef Is Nothing Then
+                        TrackError(String.Format("Opportunity/Custom Table field missing: {0} {1}", _pair(0), _pair(1)), False)
+                    ElseIf cef.ACTFieldType = mef.ACTFieldType Then
                         cef.SetValue(NewCustomRecord2, mef.GetValue(opp))
                     Else
                         TrackError(String.Format("Opportunity/Custom Table field type mismatch: {0} {1}", mef.DisplayName, cef.DisplayName), False)
@@ -718,7 +720,7 @@ Public Class frmOppToCustomTable
                             ' Make pairs of entries that tie a field in a child tables with an orid
                             Dim _pair() As String = Strings.Split(s, ":")
                             ' Set up an entry for each child table and it's orids
-                            If _pair(1) = "" Then
+                            If _pair.Length < 2 OrElse _pair(1) = "" Then
                             Else
 
                                 ' Saved entries hold the label shown in the grid, which may be an
@@ -731,7 +733,9 @@ Public Class frmOppToCustomTable
 
                                 cefc = CustomSubEntity.GetFieldDescriptorByANYString(_pair(1), EntityProManager)
 
-                                If cefc.ACTFieldType = cefp.ACTFieldType Then
+                                If cefc Is Nothing OrElse cefp Is Nothing Then
+                                    TrackError(String.Format("Product/Custom Table field missing: {0} {1}", _pair(0), _pair(1)), False)
+                                ElseIf cefc.ACTFieldType = cefp.ACTFieldType Then
                                     cefc.SetValue(NewCustomRecord3, cefp.GetValue(oppPro))
                                 Else
                                     TrackError(String.Format("Product/Custom Table field type mismatch: {0} {1}", _pair(0), cefc.DisplayName), False)

@@ -613,7 +613,7 @@ Public Class frmOppToCustomTable
                 Dim mapsplit() As String = Split(mapSplitLine, ":")
 
                 ' An empty target means the field is unmapped and is skipped.
-                If mapsplit(1) <> "" Then
+                If mapsplit.Length > 1 AndAlso mapsplit(1) <> "" Then
                     OppNewFD = CustomSubEntity.GetFieldDescriptorByANYString(mapsplit(1), EntityOppManager)
                     OppMutableFD = Opportunities.GetOpportunityFieldDescriptorByANYMutable(hostFW, mapsplit(0))
                     ' A missing field shows one message per map entry, and the remaining entries
@@ -701,7 +701,7 @@ Public Class frmOppToCustomTable
                         For Each mapSplitLine As String In ProMapSplit
                             Dim mapsplit() As String = Split(mapSplitLine, ":")
 
-                            If mapsplit(1) <> "" Then
+                            If mapsplit.Length > 1 AndAlso mapsplit(1) <> "" Then
                                 ' The saved left side is a display name or internal name, so the
                                 ' alias lookup is tried first and the display name second.
                                 ProMutableFD = Products.GetFieldDescriptorByAlias(mapsplit(0), hostFW.Products.OpportunityProductManager)
@@ -710,7 +710,9 @@ Public Class frmOppToCustomTable
                                 End If
 
                                 ProNewFD = CustomSubEntity.GetFieldDescriptorByANYString(mapsplit(1), EntityProManager)
-                                If ProNewFD.ACTFieldType = ProMutableFD.ACTFieldType Then
+                                If ProMutableFD Is Nothing OrElse ProNewFD Is Nothing Then
+                                    TrackError(String.Format("Product/Custom Table field missing: {0} {1}", mapsplit(0), mapsplit(1)), False)
+                                ElseIf ProNewFD.ACTFieldType = ProMutableFD.ACTFieldType Then
                                     ProNewFD.SetValue(ProNew, ProMutableFD.GetValue(infoline))
                                 Else
                                     TrackError(String.Format("Product/Custom Table field type mismatch: {0} {1}", mapsplit(0), ProNewFD.DisplayName), False)
