@@ -23,7 +23,7 @@ Public Class usrLabelGallanexACT
     <System.ComponentModel.Category("ACT!"), _
      System.ComponentModel.Browsable(True), _
      System.ComponentModel.Description("Set the ACT! field "), _
-     System.ComponentModel.DefaultValue("TBL_CONTACT"), _
+     System.ComponentModel.DefaultValue(""), _
      System.ComponentModel.TypeConverterAttribute(GetType(CustomControls.ACTCustomTableFieldList))> _
     Public Property ACTField() As String
         Get

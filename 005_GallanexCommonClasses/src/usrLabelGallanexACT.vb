@@ -10,7 +10,7 @@ Public Class usrLabelGallanexACT
 
     <Category("ACT!"), Browsable(True), _
             Description("Set the ACT! field "), _
-            DefaultValue("TBL_CONTACT"), _
+            DefaultValue(""), _
             TypeConverter(GetType(ACTCustomTableFieldList))> Public Property ACTField As String = String.Empty
 
     <Category("ACT!"), Browsable(True), _

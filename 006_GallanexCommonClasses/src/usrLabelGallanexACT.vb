@@ -95,7 +95,7 @@ Public Class usrLabelGallanexACT
     <System.ComponentModel.Browsable(True) _
     , System.ComponentModel.CategoryAttribute("ACT!") _
     , System.ComponentModel.Description("Set the ACT! field ") _
-    , System.ComponentModel.DefaultValue("TBL_CONTACT")> _
+    , System.ComponentModel.DefaultValue("")> _
     <System.ComponentModel.TypeConverter(GetType(CustomControls.ACTCustomTableFieldList))> _
     Public Property ACTField() As String
         Get

@@ -14,7 +14,7 @@ Public Class usrLabelGallanexACT
     End Sub
     <Category("ACT!"), _
            Browsable(True), _
-           DefaultValue("TBL_CONTACT"), _
+           DefaultValue(""), _
            TypeConverter(GetType(CustomControls.ACTCustomTableFieldList)), _
            System.ComponentModel.Description("Set the ACT! field ")> _
     Public Property ACTField() As String

@@ -27,7 +27,7 @@ Public Class usrLabelGallanexACT
 
     <System.ComponentModel.Category("ACT!")> _
     <System.ComponentModel.Description("Set the ACT! field ")> _
-    <System.ComponentModel.DefaultValue("TBL_CONTACT")> _
+    <System.ComponentModel.DefaultValue("")> _
     <System.ComponentModel.Browsable(True)> _
     <System.ComponentModel.TypeConverter(GetType(ACTCustomTableFieldList))> _
     Public Property ACTField() As String
