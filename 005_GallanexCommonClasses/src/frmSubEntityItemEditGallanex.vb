@@ -46,6 +46,7 @@ Public Class frmSubEntityItemEditGallanex
 
     Public Shared Event CurrentSubItemChanged As CustomSubEntityEventHandler
     Public Shared Event CurrentFieldValidating As CustomSubEntityEventHandler
+    Public Shared Event CurrentFieldValidated As CustomSubEntityEventHandler
 
     Public Shared Event frmSubEntityItemEditGallanexOpen As CustomSubEntityUIEventHandler
     Public Shared Event frmSubEntityItemEditGallanexClose As CustomSubEntityUIEventHandler
@@ -389,6 +390,13 @@ Public Class frmSubEntityItemEditGallanex
     End Sub
 #End Region
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Sub ResetAbortResult()
+        If Me.DialogResult = Windows.Forms.DialogResult.Abort Then Me.DialogResult = Windows.Forms.DialogResult.None
+    End Sub
+
     ''' <summary>
     ''' Values are assigned in dependency order. EntityName reads EntityManager, so the manager must
     ''' be set before the descriptor and the preference objects that use EntityName.
@@ -500,7 +508,12 @@ Public Class frmSubEntityItemEditGallanex
                 Using myFileStream As New FileStream(IconFileName, FileMode.Open)
                     myBitMap = CType(System.Drawing.Image.FromStream(myFileStream), System.Drawing.Bitmap)
                 End Using
-                Me.Icon = Icon.FromHandle(myBitMap.GetHicon())
+                Dim hIcon As IntPtr = myBitMap.GetHicon()
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
+                End Using
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                myBitMap.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
@@ -984,7 +997,8 @@ Public Class frmSubEntityItemEditGallanex
 
     ''' <summary>
     ''' Reacts only to DialogResult.Cancel. When the user declines, DialogResult becomes Abort, and
-    ''' the other Closing handler turns that into a refused close.
+    ''' the other Closing handler turns that into a refused close; Abort is cleared once this close
+    ''' is over.
     ''' </summary>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         If Me.DialogResult = DialogResult.Cancel Then
@@ -1007,6 +1021,7 @@ Public Class frmSubEntityItemEditGallanex
             Else
                 e.Cancel = True
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
     End Sub
@@ -1425,13 +1440,9 @@ Public Class frmSubEntityItemEditGallanex
 
 
     End Sub
-    ''' <summary>
-    ''' Raises the same event as Validating, so subscribers get CurrentFieldValidating twice for
-    ''' each validated field.
-    ''' </summary>
     Sub cControl_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ea As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-        RaiseEvent CurrentFieldValidating(sender, ea)
+        RaiseEvent CurrentFieldValidated(sender, ea)
     End Sub
     Public Function SaveChanges(ByVal Save As Boolean) As Boolean
         Return SaveChanges()
@@ -1610,8 +1621,8 @@ Public Class frmSubEntityItemEditGallanex
                 Catch ex As IO.FileLoadException
                     ' Compares the first 31 characters with the standard .NET load-failure text.
                     If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                        Dim fNameDotNet As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                        Dim fNamePlugIn As String = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                        Dim fNameDotNet As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                        Dim fNamePlugIn As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
                         ' The assembly is copied only when it exists in the framework folder and
                         ' is not yet in the plug-in folder. The copy takes effect after a restart.
                         If File.Exists(fNameDotNet) Then
@@ -1781,11 +1792,12 @@ Public Class frmSubEntityItemEditGallanex
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                ' After Remove, Current is the neighbouring item or Nothing. CustomSubEntityDelete
-                ' handlers therefore receive that item, not the deleted one.
-                EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim ea As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, ea)
+                ' The deleted item is kept, so CustomSubEntityDelete handlers receive it, not the
+                ' neighbouring item that is current after Remove.
+                Dim deletedItem As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(deletedItem)
+                Dim ea As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(deletedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(deletedItem, ea)
 
                 ' If items remain, the new current item is written back; an empty list closes the
                 ' window.
@@ -1882,6 +1894,7 @@ Public Class frmSubEntityItemEditGallanex
         End Try
     End Sub
     Private Sub BtnQuickPrintClick_Click(ByVal sender As Object, ByVal e As EventArgs) Handles usrPanelNavBar.BtnQuickPrintClick
+        Dim thisBGC As Color = Me.BackColor
         Try
 
             Dim Landscape As Boolean = False
@@ -1905,20 +1918,19 @@ Public Class frmSubEntityItemEditGallanex
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
                 ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
             End If
-            Dim thisBGC As Color = Me.BackColor
             Me.BackColor = System.Drawing.Color.White
             ' Lets the hidden bars and the white background repaint before the form is captured.
             Application.DoEvents()
             PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+        Catch ex As Exception
+            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
+        Finally
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
                 ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
             End If
             Me.usrPanelNavBar.Visible = True
 
             Me.BackColor = thisBGC
-
-        Catch ex As Exception
-            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
 
 
@@ -2023,8 +2035,8 @@ Public Class frmSubEntityItemEditGallanex
                 UnBindControls()
                 ' The old controls are disposed and cleared, and a white panel covers the form
                 ' while the new layout is built.
-                For Each c As Control In Me.Controls
-                    c.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
                 Me.Controls.Clear()
                 Dim thisPanel As New Windows.Forms.Panel

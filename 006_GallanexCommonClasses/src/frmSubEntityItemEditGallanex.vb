@@ -24,6 +24,7 @@ Public Class frmSubEntityItemEditGallanex
     Public Shared Event CustomSubEntityBeforeSave As CustomSubEntityEventHandler
     Public Shared Event CurrentSubItemChanged As CustomSubEntityEventHandler
     Public Shared Event CurrentFieldValidating As CustomSubEntityEventHandler
+    Public Shared Event CurrentFieldValidated As CustomSubEntityEventHandler
     Public Shared Event frmSubEntityItemEditGallanexOpen As CustomSubEntityUIEventHandler
     Public Shared Event frmSubEntityItemEditGallanexClose As CustomSubEntityUIEventHandler
     Public Shared Event EventFormOpen As CustomSubEntityUIEventHandler
@@ -462,6 +463,13 @@ Public Class frmSubEntityItemEditGallanex
     Private _RememberLastPosition As Boolean = True
     Private _NeedToRefreshList As Boolean = False
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Sub ResetAbortResult()
+        If DialogResult = Windows.Forms.DialogResult.Abort Then DialogResult = Windows.Forms.DialogResult.None
+    End Sub
+
     Public Sub New(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal HostTableName As ACTData.ACTTableName, ByVal EntityViewMode As Utilities.GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As Utilities.GallanexEnumorators.EntityTabMode, ByVal cEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal cBindingSource As BindingSource, ByVal cSubEntityItem As CustomSubEntityGallanex, ByVal cParentEntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal cParentEntityItem As CustomSubEntityGallanex, ByVal cEntityGridEx As Janus.Windows.GridEX.GridEX, ByVal Preferences_Entity As Preferences_View, ByVal Preferences As Preferences_Impact, ByVal CurrentLayoutFileName As String)
 
         ' This call is required by the Windows Form Designer.
@@ -557,7 +565,12 @@ Public Class frmSubEntityItemEditGallanex
                 Using bmpStream As New IO.FileStream(icoGallanex, IO.FileMode.Open)
                     customBmp = CType(Image.FromStream(bmpStream), Bitmap)
                 End Using
-                Me.Icon = Icon.FromHandle(customBmp.GetHicon)
+                Dim hIcon As IntPtr = customBmp.GetHicon
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
+                End Using
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                customBmp.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
@@ -927,7 +940,13 @@ Public Class frmSubEntityItemEditGallanex
                 If CType(EntityBindingSource.Current, Act.Framework.MutableEntities.MutableEntity).HasChanges Then
                     Dim sChangeNow As Windows.Forms.DialogResult = MessageBox.Show("Save changes?", EntityName, MessageBoxButtons.YesNo)
                     Select Case sChangeNow
-                        Case Windows.Forms.DialogResult.Yes : DialogResult = Windows.Forms.DialogResult.OK
+                        Case Windows.Forms.DialogResult.Yes
+                            DialogResult = Windows.Forms.DialogResult.OK
+                            If Not SaveChanges() Then
+                                DialogResult = Windows.Forms.DialogResult.None
+                                e.Cancel = True
+                                Return
+                            End If
                         Case Windows.Forms.DialogResult.No : DialogResult = Windows.Forms.DialogResult.Cancel
                     End Select
                 End If
@@ -1007,7 +1026,8 @@ Public Class frmSubEntityItemEditGallanex
     ''' <summary>
     ''' Runs only for Cancel. The ConfirmCancel preference is written as FALSE the first time it is
     ''' missing. When it is TRUE the user is asked, with No as the default. No sets Abort, which
-    ''' makes the other Closing handler refuse to close as well.
+    ''' makes the other Closing handler refuse this close as well; Abort is cleared once this close
+    ''' is over, so a later close is handled again.
     ''' </summary>
     Private Sub FormClosing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If DialogResult = Windows.Forms.DialogResult.Cancel Then
@@ -1023,6 +1043,7 @@ Public Class frmSubEntityItemEditGallanex
             Else
                 e.Cancel = True
                 DialogResult = Windows.Forms.DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
     End Sub
@@ -1323,7 +1344,7 @@ Public Class frmSubEntityItemEditGallanex
 
     Public Sub cControl_Validated(ByVal sender As Object, ByVal e As EventArgs)
         Dim ea As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-        RaiseEvent CurrentFieldValidating(sender, ea)
+        RaiseEvent CurrentFieldValidated(sender, ea)
     End Sub
 
     Public Function SaveChanges(ByVal Save As Boolean) As Boolean
@@ -1700,17 +1721,18 @@ Public Class frmSubEntityItemEditGallanex
     End Sub
 
     ''' <summary>
-    ''' After Remove the binding source has already moved. The Delete event and Update therefore
-    ''' receive the record that became current, not the removed one. When no record is left, the
-    ''' form closes.
+    ''' The removed record is kept, so the Delete event receives it. After Remove the binding source
+    ''' has already moved, so Update receives the record that became current. When no record is
+    ''' left, the form closes.
     ''' </summary>
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If Result = Windows.Forms.DialogResult.Yes Then
-                EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim ea As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, ea)
+                Dim deletedItem As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(deletedItem)
+                Dim ea As New Gallanex.Common.Classes.CustomEntityItemEventArgs(deletedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(deletedItem, ea)
                 If EntityBindingSource.Current IsNot Nothing Then
                     EntityBindingSource.Current.Update()
                     UpdateNavBar()
@@ -1813,6 +1835,7 @@ Public Class frmSubEntityItemEditGallanex
     ''' DoEvents repaints before the client area is captured; afterwards both are restored.
     ''' </summary>
     Private Sub BtnQuickPrintClick_Click(sender As Object, e As EventArgs) Handles usrPanelNavBar.BtnQuickPrintClick
+        Dim clr As Color = BackColor()
         Try
             Dim pb As Boolean = False
 
@@ -1830,15 +1853,15 @@ Public Class frmSubEntityItemEditGallanex
             usrPanelNavBar.Visible = False
             usrPanelNavBar.Visible = False
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-            Dim clr As Color = BackColor()
             BackColor = Color.White
             Application.DoEvents()
             PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+        Catch ex As Exception
+            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
+        Finally
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
             usrPanelNavBar.Visible = True
             BackColor = clr
-        Catch ex As Exception
-            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
     End Sub
 
@@ -1955,8 +1978,8 @@ Public Class frmSubEntityItemEditGallanex
                 Cursor.Current = Windows.Forms.Cursors.WaitCursor
                 CurrentLayoutFileName = LayoutFileNameAndPath
                 UnBindControls()
-                For Each x As Control In Me.Controls
-                    x.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
                 Me.Controls.Clear()
                 BindingsControlsCompleted = False

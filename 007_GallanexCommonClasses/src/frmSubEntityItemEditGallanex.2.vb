@@ -457,7 +457,8 @@ Partial Public Class frmSubEntityItemEditGallanex
     ''' <summary>
     ''' This second handler also handles Me.Closing and works with the one above through
     ''' DialogResult. A declined cancel turns into Abort, which the other handler treats as "keep
-    ''' the form open". A confirmed cancel stays Cancel, so the form closes without saving.
+    ''' the form open"; Abort is cleared once this close is over. A confirmed cancel stays Cancel,
+    ''' so the form closes without saving.
     ''' </summary>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If DialogResult = DialogResult.Cancel Then
@@ -476,8 +477,13 @@ Partial Public Class frmSubEntityItemEditGallanex
             Else
                 e.Cancel = True
                 DialogResult = DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
+    End Sub
+
+    Private Sub ResetAbortResult()
+        If DialogResult = DialogResult.Abort Then DialogResult = DialogResult.None
     End Sub
 
     ''' <summary>

@@ -101,12 +101,12 @@ Partial Public Class frmSubEntityItemEditGallanex
     End Sub
 
     ''' <summary>
-    ''' This has no error handling, so an exception from a CurrentFieldValidating handler
+    ''' This has no error handling, so an exception from a CurrentFieldValidated handler
     ''' reaches the caller.
     ''' </summary>
     Public Sub cControl_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim oEventArgs As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-        RaiseEvent CurrentFieldValidating(sender, oEventArgs)
+        RaiseEvent CurrentFieldValidated(sender, oEventArgs)
     End Sub
 
     ''' <summary>
@@ -244,8 +244,8 @@ Partial Public Class frmSubEntityItemEditGallanex
                 If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
                     ' The framework copy of the assembly is copied into the Plugins folder
                     ' only when it exists, no copy is already there, and the user agrees.
-                    Dim sFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                    Dim sACTPluginFilePath As String = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                    Dim sFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                    Dim sACTPluginFilePath As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
 
                     If IO.File.Exists(sFilePath) Then
                         If IO.File.Exists(sACTPluginFilePath) = False Then
@@ -394,12 +394,13 @@ Partial Public Class frmSubEntityItemEditGallanex
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                ' After Remove the binding source points at the neighbouring record, so the
-                ' delete event and the Update below get that record, not the removed one.
-                EntityBindingSource.Remove(EntityBindingSource.Current)
+                ' The removed record is kept for the delete event. After Remove the binding source
+                ' points at the neighbouring record, so the Update below gets that one.
+                Dim oDeleted As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(oDeleted)
 
-                Dim oEventArgs As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, oEventArgs)
+                Dim oEventArgs As New CustomEntityItemEventArgs(CType(oDeleted, CustomSubEntityGallanex), ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(oDeleted, oEventArgs)
 
                 If Not EntityBindingSource.Current Is Nothing Then
                     EntityBindingSource.Current.Update()

@@ -211,13 +211,15 @@ Partial Public Class frmSubEntityItemEditGallanex
                 ' it is captured.
                 System.Windows.Forms.Application.DoEvents()
 
-                'Print the form
-                PrintForm1.Print(Me, CType(4, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption))
-
-                ' Restores what was hidden and recolored before printing.
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                Me.usrPanelNavBar.Visible = True
-                Me.BackColor = originalBackColor
+                Try
+                    'Print the form
+                    PrintForm1.Print(Me, CType(4, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption))
+                Finally
+                    ' Restores what was hidden and recolored before printing.
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    Me.usrPanelNavBar.Visible = True
+                    Me.BackColor = originalBackColor
+                End Try
 
             End If
 

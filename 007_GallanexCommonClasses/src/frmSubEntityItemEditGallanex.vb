@@ -132,6 +132,7 @@ Partial Public Class frmSubEntityItemEditGallanex
 #Region "CurrentPropertyValidating"
 
     Public Shared Event CurrentFieldValidating As CustomSubEntityEventHandler
+    Public Shared Event CurrentFieldValidated As CustomSubEntityEventHandler
 
 #End Region
 

@@ -63,6 +63,7 @@ Public Class frmSubEntityItemEditGallanex
     Public Shared Event CustomSubEntityBeforeSave As CustomSubEntityEventHandler
     Public Shared Event CurrentSubItemChanged As CustomSubEntityEventHandler
     Public Shared Event CurrentFieldValidating As CustomSubEntityEventHandler
+    Public Shared Event CurrentFieldValidated As CustomSubEntityEventHandler
 
 
     ''' <summary>
@@ -587,12 +588,19 @@ Public Class frmSubEntityItemEditGallanex
                 Using fs As New System.IO.FileStream(iconFileNameAndPath, IO.FileMode.Open)
                     bmp = CType(Bitmap.FromStream(fs), Bitmap)
                 End Using
-                Me.Icon = System.Drawing.Icon.FromHandle(bmp.GetHicon)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
+                End Using
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                bmp.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
         End Try
     End Sub
+    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
     Private Compiler As Gallanex.Common.Utilities.CompilerDynamicVB
     ''' <summary>
     ''' Public entry point for callers. The argument is not used.
@@ -941,7 +949,8 @@ Public Class frmSubEntityItemEditGallanex
     ''' <summary>
     ''' This handler and frmEntitytItemEditGallanex_Closing both handle MyBase.Closing. Declining the
     ''' cancel here sets DialogResult to Abort, which is the value the other handler treats as "keep
-    ''' the form open and do nothing else". Change the two together.
+    ''' the form open and do nothing else"; Abort is cleared once this close is over. Change the two
+    ''' together.
     ''' </summary>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If DialogResult = Windows.Forms.DialogResult.Cancel Then
@@ -965,8 +974,13 @@ Public Class frmSubEntityItemEditGallanex
             Else
                 e.Cancel = True
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
+    End Sub
+
+    Private Sub ResetAbortResult()
+        If Me.DialogResult = Windows.Forms.DialogResult.Abort Then Me.DialogResult = Windows.Forms.DialogResult.None
     End Sub
 
 
@@ -1305,7 +1319,7 @@ Public Class frmSubEntityItemEditGallanex
     Public Sub cControl_Validated(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
-        RaiseEvent CurrentFieldValidating(sender, args)
+        RaiseEvent CurrentFieldValidated(sender, args)
 
     End Sub
 #End Region
@@ -1495,8 +1509,8 @@ Public Class frmSubEntityItemEditGallanex
                         ' runtime version. It is copied into Plugins only with the user's consent
                         ' and only when no copy is there yet. The host must be restarted to load
                         ' it.
-                        Dim sourceFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType().Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                        Dim fileDesinationPath As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                        Dim sourceFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType().Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                        Dim fileDesinationPath As String = System.Windows.Forms.Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
 
                         If File.Exists(sourceFilePath) Then
                             If Not File.Exists(fileDesinationPath) Then
@@ -1686,11 +1700,12 @@ Public Class frmSubEntityItemEditGallanex
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
 
-                ' After Remove, Current is the record that moved into the freed position. That
-                ' record is the delete event's sender and is then updated.
-                Me.EntityBindingSource.Remove(Me.EntityBindingSource.Current)
-                Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
-                RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, args)
+                ' The removed record is the delete event's sender. After Remove, Current is the
+                ' record that moved into the freed position, which is then updated.
+                Dim removedItem As Object = Me.EntityBindingSource.Current
+                Me.EntityBindingSource.Remove(removedItem)
+                Dim args As New CustomEntityItemEventArgs(removedItem, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
+                RaiseEvent CustomSubEntityDelete(removedItem, args)
                 If Me.EntityBindingSource.Current IsNot Nothing Then
                     Me.EntityBindingSource.Current.Update()
                     Me.UpdateNavBar()
@@ -1782,6 +1797,7 @@ Public Class frmSubEntityItemEditGallanex
 
 
     Private Sub BtnQuickPrintClick_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles usrPanelNavBar.BtnQuickPrintClick
+        Dim col1 As System.Drawing.Color = Me.BackColor
         Try
             Dim bboolean As Boolean = False
             Try
@@ -1810,15 +1826,15 @@ Public Class frmSubEntityItemEditGallanex
             ' The nav bar and designer toolbar are hidden and the background turned white before
             ' capture. DoEvents lets the form repaint so the print shows that state. All of it is
             ' restored afterwards.
-            Dim col1 As System.Drawing.Color = Me.BackColor
             Me.BackColor = Color.White
             Application.DoEvents()
             Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+        Catch ex As Exception
+            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
+        Finally
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
             Me.usrPanelNavBar.Visible = True
             Me.BackColor = col1
-        Catch ex As Exception
-            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
     End Sub
 
@@ -1923,9 +1939,8 @@ Public Class frmSubEntityItemEditGallanex
                 Me.UnBindControls()
                 'need to remove all controls, clear layout.. want to make sure
                 'we get a reload
-                Dim control As Windows.Forms.Control
-                For Each control In Me.Controls
-                    control.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
 
                 Me.Controls.Clear()
