@@ -595,7 +595,7 @@ Public Class ACTAPPFunctions
         NewCMB.LargeImage = CommandBarControl.LargeImage
         NewCMB.Parent = CommandBarControl.Parent
         NewCMB.SmallImage = CommandBarControl.SmallImage
-        NewCMB.Text = CommandBarControl.Text
+        NewCMB.Text = IIf(MenuText = Nothing, CommandBarControl.Text, MenuText)
         NewCMB.ToolTip = CommandBarControl.ToolTip
         HideMenuItem(OldURN, ACTAPP)
         Dim cParent As Act.UI.Core.CommandBarControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(OldURN))

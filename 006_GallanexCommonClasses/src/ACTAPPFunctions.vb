@@ -852,7 +852,7 @@ Public Class ACTAPPFunctions
                     NewOptionMenu.LargeImage = OptionMenu.LargeImage
                     NewOptionMenu.Parent = OptionMenu.Parent
                     NewOptionMenu.SmallImage = OptionMenu.SmallImage
-                    NewOptionMenu.Text = OptionMenu.Text
+                    NewOptionMenu.Text = IIf(MenuText = Nothing, OptionMenu.Text, MenuText)
                     NewOptionMenu.ToolTip = OptionMenu.ToolTip
                     ' The original is only hidden, not removed. A second call would find it again
                     ' and add another replacement, which is why the header says to call this only

@@ -589,7 +589,7 @@ Public Class ACTAPPFunctions
                 tmb2.LargeImage = tmb.LargeImage
                 tmb2.Parent = tmb.Parent
                 tmb2.SmallImage = tmb.SmallImage
-                tmb2.Text = tmb.Text
+                tmb2.Text = CType(IIf(MenuText = Nothing, tmb.Text, MenuText), String)
                 tmb2.ToolTip = tmb.ToolTip
                 ' The original is hidden, not removed, so RestoreMenuItem can show it again.
                 HideMenuItem(OldURN, ACTAPP)
@@ -762,7 +762,7 @@ Public Class ACTAPPFunctions
         Try
             If RemoveFirstIfExists Then
                 If HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Contains(sURN) Then
-                    Dim item As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap32)
+                    Dim item As Act.UI.Core.CommandBarControl = HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Item(sURN)
                     HostApplication.RevokeCommand(sURN)
                     HostApplication.Explorer.CommandBarCollection.Item(sToolBarName).ControlCollection.Remove(item)
                 End If
@@ -1169,8 +1169,8 @@ Public Class ACTAPPFunctions
             CustomViewMenu.Parent = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Add(CustomViewMenu)
             Dim NewBtn As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton("New " + CustomViewName + "...", "New " + CustomViewName, Nothing, "act-ui://com.act/application/menu/" + sEntityName + "/New:" + sEntityName, Nothing, Nothing)
-            Dim ModifyBtn As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton("Modify" + CustomViewName + "...", "Modify " + CustomViewName, Nothing, "act-ui://com.act/application/menu/" + sEntityName + "/Modify:" + sEntityName, Nothing, Nothing)
-            Dim DeleteBtn As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton("Delete" + CustomViewName + "...", "Delete " + CustomViewName, Nothing, "act-ui://com.act/application/menu/" + sEntityName + "/Delete:" + sEntityName, Nothing, Nothing)
+            Dim ModifyBtn As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton("Modify " + CustomViewName + "...", "Modify " + CustomViewName, Nothing, "act-ui://com.act/application/menu/" + sEntityName + "/Modify:" + sEntityName, Nothing, Nothing)
+            Dim DeleteBtn As Act.UI.Core.CommandBarButton = New Act.UI.Core.CommandBarButton("Delete " + CustomViewName + "...", "Delete " + CustomViewName, Nothing, "act-ui://com.act/application/menu/" + sEntityName + "/Delete:" + sEntityName, Nothing, Nothing)
 
             ' All three commands share Handler, so the handler has to tell them apart by URN.
             ACTAPP.RegisterCommand("act-ui://com.act/application/menu/" + sEntityName + "/New:" + sEntityName, Handler)

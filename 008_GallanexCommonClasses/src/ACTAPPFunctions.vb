@@ -529,8 +529,8 @@ Public Class ACTAPPFunctions
     ''' <summary>
     ''' Hides the host's menu item and puts a copy at the same index. The copy's URN is
     ''' "GALLANEX:" plus OldURN and it is registered to Handler. The host's own command stays
-    ''' registered, and RestoreMenuItem can undo the change. The copy takes the original's text,
-    ''' tooltip, images and flags.
+    ''' registered, and RestoreMenuItem can undo the change. The copy takes MenuText as its text
+    ''' (the original's text when MenuText is empty) and the original's tooltip, images and flags.
     ''' </summary>
     Public Shared Sub ReplaceMenuItem(ByVal OldURN As String, ByVal MenuText As String, ByVal Handler As Act.UI.CommandHandler, ByVal ACTAPP As Act.UI.ActApplication)
         Try
@@ -557,7 +557,7 @@ Public Class ACTAPPFunctions
                 ACT_BTN.LargeImage = ACT_MENU.LargeImage
                 ACT_BTN.Parent = ACT_MENU.Parent
                 ACT_BTN.SmallImage = ACT_MENU.SmallImage
-                ACT_BTN.Text = ACT_MENU.Text
+                ACT_BTN.Text = IIf(MenuText = Nothing, ACT_MENU.Text, MenuText)
                 ACT_BTN.ToolTip = ACT_MENU.ToolTip
 
                 HideMenuItem(OldURN, ACTAPP)
@@ -738,7 +738,7 @@ Public Class ACTAPPFunctions
         Try
             If RemoveFirstIfExists Then
                 If HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection.Contains(sURN) Then
-                    Dim ACT_BTNRemove As New Act.UI.Core.CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap32)
+                    Dim ACT_BTNRemove As Act.UI.Core.CommandBarControl = HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection(sURN)
                     HostApplication.RevokeCommand(sURN)
                     HostApplication.Explorer.CommandBarCollection(sToolBarName).ControlCollection.Remove(ACT_BTNRemove)
                 End If

@@ -341,7 +341,7 @@ Public Class ACTAPPFunctions
                 MenuCommandButton.LargeImage = oMenuCommandBarControl.LargeImage
                 MenuCommandButton.Parent = oMenuCommandBarControl.Parent
                 MenuCommandButton.SmallImage = oMenuCommandBarControl.SmallImage
-                MenuCommandButton.Text = oMenuCommandBarControl.Text
+                MenuCommandButton.Text = IIf(MenuText = Nothing, oMenuCommandBarControl.Text, MenuText)
                 MenuCommandButton.ToolTip = oMenuCommandBarControl.ToolTip
 
                 ' The original is only hidden, not removed, so RestoreMenuItem can show it again.
