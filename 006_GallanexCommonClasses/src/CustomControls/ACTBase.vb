@@ -340,9 +340,9 @@ Namespace CustomControls
             ' Any hive other than these two also yields Nothing.
             Select Case _mruKeyHive
                 Case MRUKeyHive.CurrentUser
-                    key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_mruKey, writable)
+                    key = If(writable, Microsoft.Win32.Registry.CurrentUser.CreateSubKey(_mruKey), Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_mruKey, False))
                 Case MRUKeyHive.LocalMachine
-                    key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(_mruKey, writable)
+                    key = If(writable, Microsoft.Win32.Registry.LocalMachine.CreateSubKey(_mruKey), Microsoft.Win32.Registry.LocalMachine.OpenSubKey(_mruKey, False))
             End Select
             Return key
         End Function
@@ -403,10 +403,13 @@ Namespace CustomControls
                     Try
                         key = GetMRUKey(True)
                         If key IsNot Nothing Then
-                            ' The value name comes from Items.Count after the Add. If three
-                            ' entries were loaded, the new text is item four and is written as
-                            ' "url4", which keeps the names in sequence for MRUFill to read back.
-                            key.SetValue(String.Format("url{0}", Me.Items.Count), Me.Text)
+                            ' The text takes the first free number, so MRUFill, which stops at
+                            ' the first gap, reads it back. With url1 to url3 stored, it is "url4".
+                            Dim n As Integer = 1
+                            While key.GetValue(String.Format("url{0}", n)) IsNot Nothing
+                                n += 1
+                            End While
+                            key.SetValue(String.Format("url{0}", n), Me.Text)
                         End If
                     Catch ex As Exception
                         TraceIgnoredError(ex)
