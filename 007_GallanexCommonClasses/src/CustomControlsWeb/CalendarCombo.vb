@@ -387,7 +387,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
       Public Property [Font]() As String
             Get
-                Return Style("Font")
+                Return Style("font-family") & ", " & Style("font-size")
             End Get
             Set(ByVal value As String)
                 Dim fontObj As Font
@@ -423,6 +423,7 @@ Namespace CustomControlsWeb
                 If fontObj.Strikeout Then
                     Style("text-decoration") = (Style("text-decoration") & " line-through").Trim
                 End If
+                fontObj.Dispose()
             End Set
         End Property
 

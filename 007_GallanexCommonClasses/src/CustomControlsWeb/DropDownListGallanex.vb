@@ -30,15 +30,15 @@ Namespace CustomControlsWeb
         <Browsable(False)>
         Public Property [Size]() As String
             Get
-                Return MyBase.Style("Height") & ", " & Style("Width")
+                Return MyBase.Style("Width") & ", " & Style("Height")
             End Get
             Set(value As String)
-                ' Expects "width, height" in pixels without units. For example, "200, 24" gives
-                ' Width "200px" and Height "24px". Only the height part is trimmed. A value
-                ' without a comma first sets Height to the whole string, then throws
-                ' ArgumentOutOfRangeException on the width step.
-                MyBase.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
-                MyBase.Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Expects "width, height" in pixels, with or without px. For example, "200, 24"
+                ' gives Width "200px" and Height "24px". A value without a comma first sets
+                ' Height to the whole string, then throws ArgumentOutOfRangeException on the
+                ' width step.
+                MyBase.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim().Replace("px", "") & "px"
+                MyBase.Style("Width") = value.Substring(0, value.IndexOf(",")).Trim().Replace("px", "") & "px"
             End Set
         End Property
         <Browsable(False)>
@@ -49,14 +49,14 @@ Namespace CustomControlsWeb
             Set(value As String)
                 ' Expects "left, top". For example, "10, 20" gives Left "10px" and Top "20px".
                 ' Trimming and the no-comma case behave as in Size.
-                MyBase.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
-                MyBase.Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                MyBase.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim().Replace("px", "") & "px"
+                MyBase.Style("Left") = value.Substring(0, value.IndexOf(",")).Trim().Replace("px", "") & "px"
             End Set
         End Property
         <Browsable(False)>
         Public Property Font() As String
             Get
-                Return Style("Font")
+                Return Style("font-family") & ", " & Style("font-size")
             End Get
             Set(value As String)
                 Dim tc As System.ComponentModel.TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
@@ -65,23 +65,30 @@ Namespace CustomControlsWeb
                 ' style=Bold" gives font-family Arial, font-size "9pt" and font-weight 700.
                 Dim fnt As System.Drawing.Font = DirectCast(tc.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
                 MyBase.Style("font-family") = fnt.Name
-                MyBase.Style("font-size") = fnt.Size.ToString() & "pt"
-                ' Style entries are only ever added here. A later font without bold, italic or
-                ' underline keeps the entries written by an earlier one.
+                MyBase.Style("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                ' A later font without bold, italic or underline removes the entries written by
+                ' an earlier one.
                 If fnt.Bold Then
                     MyBase.Style("font-weight") = "700"
+                Else
+                    MyBase.Style.Remove("font-weight")
                 End If
                 If fnt.Italic Then
                     MyBase.Style("font-style") = "italic"
+                Else
+                    MyBase.Style.Remove("font-style")
                 End If
                 If fnt.Underline Then
                     MyBase.Style("text-decoration") = "underline"
+                Else
+                    MyBase.Style.Remove("text-decoration")
                 End If
-                ' Checked after Underline, so when both are set, line-through replaces underline
-                ' in the single text-decoration entry.
+                ' Checked after Underline and added to it, so when both are set, the single
+                ' text-decoration entry holds both.
                 If fnt.Strikeout Then
-                    MyBase.Style("text-decoration") = "line-through"
+                    MyBase.Style("text-decoration") = (MyBase.Style("text-decoration") & " line-through").Trim()
                 End If
+                fnt.Dispose()
             End Set
         End Property
 
@@ -487,7 +494,7 @@ Namespace CustomControlsWeb
 
                 If Not (tc Is Nothing) Then
                     'show or hide tab headers
-                    If Me.TabControlShowTabs = "FALSE" Then
+                    If String.Compare(Me.TabControlShowTabs, "FALSE", True) = 0 Then
                         tc.ShowTabs = False
                     Else
                         tc.ShowTabs = True

@@ -75,7 +75,7 @@ Public Class DropDownListLookupGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Shadows Property Font() As String
         Get
-            Return Me.Style("Font")
+            Return Me.Style("font-family") + ", " + Me.Style("font-size")
         End Get
         Set(ByVal value As String)
             Dim fontDes As System.Drawing.Font
@@ -95,6 +95,7 @@ Public Class DropDownListLookupGallanex
             ' Shares the text-decoration key with underline, so both flags are combined.
             If fontDes.Strikeout Then decoration = (decoration & " line-through").Trim()
             If decoration <> String.Empty Then Me.Style("text-decoration") = decoration Else Me.Style.Remove("text-decoration")
+            fontDes.Dispose()
         End Set
     End Property
 

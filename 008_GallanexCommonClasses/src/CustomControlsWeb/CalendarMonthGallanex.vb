@@ -42,7 +42,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
              Public Property Font() As String
             Get
-                Return Me.Style.Item("Font")
+                Return Me.Style.Item("font-family") + ", " + Me.Style.Item("font-size")
             End Get
             Set(ByVal value As String)
                 Dim font1 As System.Drawing.Font
@@ -81,6 +81,7 @@ Namespace CustomControlsWeb
                 If font1.Strikeout Then
                     Me.Style.Item("text-decoration") = (Me.Style.Item("text-decoration") + " line-through").Trim
                 End If
+                font1.Dispose()
             End Set
         End Property
 

@@ -61,18 +61,18 @@ Public Class DropDownListGallanex
 #Region "Style Properties"
     ''' <summary>
     ''' The setter expects "width, height" in pixels with no unit, so "200, 21" gives Width 200px
-    ''' and Height 21px. Without a comma, IndexOf returns -1 and Substring(0, -1) throws. The getter
-    ''' returns height first, units included.
+    ''' and Height 21px; px units are accepted too. Without a comma, IndexOf returns -1 and
+    ''' Substring(0, -1) throws. The getter returns width first, units included.
     ''' </summary>
     <System.ComponentModel.Browsable(False)> _
     Public Property Size() As String
         Get
-            Return Style("Height") & ", " & Style("Width")
+            Return Style("Width") & ", " & Style("Height")
         End Get
         Set(ByVal value As String)
             ' Text after the first comma is the height, trimmed of the space after the comma.
-            Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-            Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+            Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Style("Width") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
         End Set
     End Property
     ''' <summary>
@@ -85,14 +85,14 @@ Public Class DropDownListGallanex
             Return Style("Left") & ", " & Style("Top")
         End Get
         Set(ByVal value As String)
-            Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-            Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+            Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Style("Left") = value.Substring(0, value.IndexOf(",")).Trim.Replace("px", "") & "px"
         End Set
     End Property
     <System.ComponentModel.Browsable(False)> _
     Public Property Font() As String
         Get
-            Return Style("Font")
+            Return Style("font-family") & ", " & Style("font-size")
         End Get
         Set(ByVal value As String)
             Dim oFont As Font
@@ -102,16 +102,16 @@ Public Class DropDownListGallanex
             ' 9pt, style=Bold".
             oFont = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), Font)
             Style("font-family") = oFont.Name
-            ' Points are formatted with the current culture, so 9.75 becomes "9.75pt" or "9,75pt".
-            Style("font-size") = oFont.Size.ToString & "pt"
-            ' Style entries are only ever added. A later font without bold or italic keeps an
-            ' earlier weight or style.
-            If oFont.Bold Then Style("font-weight") = "700"
-            If oFont.Italic Then Style("font-style") = "italic"
-            If oFont.Underline Then Style("text-decoration") = "underline"
-            ' This runs after the underline line, so a font with both flags ends up with
-            ' line-through only.
-            If oFont.Strikeout Then Style("text-decoration") = "line-through"
+            ' Points are formatted with the invariant culture, so 9.75 becomes "9.75pt".
+            Style("font-size") = oFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            ' A later font without bold or italic removes an earlier weight or style.
+            If oFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+            If oFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+            If oFont.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
+            ' This runs after the underline line and adds to it, so a font with both flags
+            ' keeps both.
+            If oFont.Strikeout Then Style("text-decoration") = (Style("text-decoration") & " line-through").Trim
+            oFont.Dispose()
         End Set
     End Property
     ''' <summary>
@@ -500,7 +500,7 @@ Public Property EntityListLookup() As Act.Framework.CustomEntities.CustomEntityL
             Dim pTabControl As Gallanex.Common.Classes.CustomControls.TabControlGallanex = Nothing
             Dim pTabPage As System.Windows.Forms.TabPage
             If Not pTabControl Is Nothing Then
-                If TabControlShowTabs = "FALSE" Then pTabControl.ShowTabs = False Else pTabControl.ShowTabs = True
+                If String.Compare(TabControlShowTabs, "FALSE", True) = 0 Then pTabControl.ShowTabs = False Else pTabControl.ShowTabs = True
 
                 If Not Value.ToString = String.Empty Then
                     For Each pTabPage In pTabControl.TabPages

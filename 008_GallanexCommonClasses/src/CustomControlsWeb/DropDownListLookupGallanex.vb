@@ -90,12 +90,12 @@ Public Class DropDownListLookupGallanex
   End Property
 
     ''' <summary>
-    ''' The getter reads a "Font" style key that the setter never writes.
+    ''' The getter reads back the font-family and font-size style keys that the setter writes.
     ''' </summary>
     <Browsable(False)> _
   Public Property Font() As String
         Get
-            Return Me.Style.Item("Font")
+            Return Me.Style.Item("font-family") + ", " + Me.Style.Item("font-size")
         End Get
         Set(ByVal Value As String)
             Dim tc As System.ComponentModel.TypeConverter
@@ -130,6 +130,7 @@ Public Class DropDownListLookupGallanex
                 ' This is added after underline, so a font with both styles renders both.
                 Me.Style.Item("text-decoration") = (Me.Style.Item("text-decoration") + " line-through").Trim
             End If
+            newfont.Dispose()
 
         End Set
   End Property
