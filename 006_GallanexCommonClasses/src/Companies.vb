@@ -403,12 +403,13 @@ Public Class Companies
         Try
             ' Nothing is returned when the user closes the picker without OK. The list passed in
             ' is used to preselect companies.
-            Dim frmSelectGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, sEntityType)
-            frmSelectGroupCompany.SelectedCompanies = cCompanyList
-            frmSelectGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-            If frmSelectGroupCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Return frmSelectGroupCompany.SelectedCompanies
-            End If
+            Using frmSelectGroupCompany As frmSelectGroupCompany = New frmSelectGroupCompany(HostFramework, sEntityType)
+                frmSelectGroupCompany.SelectedCompanies = cCompanyList
+                frmSelectGroupCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+                If frmSelectGroupCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Return frmSelectGroupCompany.SelectedCompanies
+                End If
+            End Using
             Return Nothing
         Catch ex As Exception
             Throw ex
@@ -474,7 +475,7 @@ Public Class Companies
                 If sFieldName.IndexOf(".") <> -1 Then
                     Dim sFirstPart As String = sFieldName.Substring(0, sFieldName.IndexOf("."))
                     Dim sSecondPart As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
-                    If cFieldDescriptor Is Nothing Then cFieldDescriptor = GetCompanyFieldDescriptorByColumnName(HostFramework, sFieldName)
+                    If cFieldDescriptor Is Nothing Then cFieldDescriptor = GetCompanyFieldDescriptorByColumnName(HostFramework, sSecondPart)
                 End If
                 If cFieldDescriptor Is Nothing Then If sFieldName.StartsWith("COMPANY ") = True Then cFieldDescriptor = GetCompanyFieldDescriptorByColumnName(HostFramework, sFieldName.Substring(8))
                 If cFieldDescriptor Is Nothing Then If sFieldName.StartsWith("COMPANY ") = True Then cFieldDescriptor = GetCompanyFieldDescriptorByDataMember(HostFramework, sFieldName.Substring(8))

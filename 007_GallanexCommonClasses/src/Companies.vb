@@ -163,14 +163,15 @@ Public Class Companies
 #If Not DEBUG Then
     Try
 #End If
-        Dim frm As New frmSelectGroupCompany(HostFramework, sEntityType)
-        frm.SelectedCompanies = cCompanyList
-        frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
-        If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            Return frm.SelectedCompanies
-        Else
-            Return Nothing
-        End If
+        Using frm As New frmSelectGroupCompany(HostFramework, sEntityType)
+            frm.SelectedCompanies = cCompanyList
+            frm.SelectedEntityType = frmSelectGroupCompany.EntityType.Companies
+            If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                Return frm.SelectedCompanies
+            Else
+                Return Nothing
+            End If
+        End Using
 #If Not DEBUG Then
     Catch ex As Exception
         Throw ex
@@ -234,7 +235,7 @@ Public Class Companies
                         FIELDNAME = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
 
                         If fdes Is Nothing Then
-                            fdes = GetCompanyFieldDescriptorByColumnName(HostFramework, sFieldName)
+                            fdes = GetCompanyFieldDescriptorByColumnName(HostFramework, FIELDNAME)
                         End If
                     End If
 
@@ -308,7 +309,7 @@ Public Class Companies
 
 
         For Each CompanyFieldDescriptor In HostFramework.Companies.GetFieldDescriptors
-            If sDisplayName.ToUpper = CompanyFieldDescriptor.DisplayName.ToUpper Then
+            If CompanyFieldDescriptor.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = CompanyFieldDescriptor.DisplayName.ToUpper Then
                 Return CompanyFieldDescriptor
             End If
         Next
@@ -555,11 +556,11 @@ Public Class Companies
                     Exit Select
                 Case Act.Framework.Database.FieldDataType.Number
                     Try
-                        iValue = CType(ACTFD.GetValue(CurrentCompany), Integer)
-                        If iValue = 0 Then
+                        Dim nValue As Decimal = CType(ACTFD.GetValue(CurrentCompany), Decimal)
+                        If nValue = 0 Then
                             sTempValue = ""
                         Else
-                            sTempValue = iValue.ToString("d")
+                            sTempValue = nValue.ToString()
                         End If
                     Catch ex As Exception
 

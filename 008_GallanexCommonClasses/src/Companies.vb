@@ -319,18 +319,19 @@ Public Class Companies
     Public Shared Function GetCompaniesfromPicker(ByVal HostFramework As ActFramework, ByVal cCompanyList As CompanyList, ByVal sEntityType As String) As CompanyList
 
         Try
-            Dim cPickCompany As New frmSelectGroupCompany(HostFramework, sEntityType)
+            Using cPickCompany As New frmSelectGroupCompany(HostFramework, sEntityType)
 
-            cPickCompany.SelectedCompanies = cCompanyList
-            ' The entity type is always set to Company here, whatever sEntityType was passed to
-            ' the constructor.
-            cPickCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Company
+                cPickCompany.SelectedCompanies = cCompanyList
+                ' The entity type is always set to Company here, whatever sEntityType was passed to
+                ' the constructor.
+                cPickCompany.SelectedEntityType = frmSelectGroupCompany.EntityType.Company
 
-            If cPickCompany.ShowDialog = DialogResult.OK Then
-                Return cPickCompany.SelectedCompanies
-            Else
-                Return Nothing
-            End If
+                If cPickCompany.ShowDialog = DialogResult.OK Then
+                    Return cPickCompany.SelectedCompanies
+                Else
+                    Return Nothing
+                End If
+            End Using
 
         Catch ex As Exception
             Throw ex
@@ -410,7 +411,7 @@ Public Class Companies
                     Dim sColumn As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
 
                     ' split it into table.column and try those raw values
-                    If cField Is Nothing Then cField = GetCompanyFieldDescriptorByColumnName(HostFramework, sFieldName)
+                    If cField Is Nothing Then cField = GetCompanyFieldDescriptorByColumnName(HostFramework, sColumn)
                 End If
 
                 If cField Is Nothing Then If sFieldName.StartsWith("COMPANY ") Then cField = GetCompanyFieldDescriptorByColumnName(HostFramework, sFieldName.Substring(8))
@@ -470,7 +471,7 @@ Public Class Companies
         Dim aFields As Object = HostFramework.Companies.GetFieldDescriptors
 
         For Each cField As CompanyFieldDescriptor In aFields
-            If sDisplayName.ToUpper = cField.DisplayName.ToUpper Then
+            If cField.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = cField.DisplayName.ToUpper Then
                 Return cField
             End If
         Next
@@ -721,12 +722,12 @@ Public Class Companies
 
                 Case FieldDataType.Number
                     Try
-                        iCurrentNum = CInt(cField.GetValue(CurrentCompany))
+                        Dim nCurrentNum As Decimal = CDec(cField.GetValue(CurrentCompany))
 
-                        If iCurrentNum = Nothing Then
+                        If nCurrentNum = Nothing Then
                             sReturnValue = ""
                         Else
-                            sReturnValue = iCurrentNum.ToString("d")
+                            sReturnValue = nCurrentNum.ToString()
                         End If
 
 
