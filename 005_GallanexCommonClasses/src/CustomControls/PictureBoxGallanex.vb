@@ -114,16 +114,16 @@ Public Class PictureBoxGallanex
         If open.ShowDialog() = DialogResult.OK Then
             ' Open and load the image into the picturebox
             Try
-                ' The image is cleared before loading, so if FromFile throws, the box stays empty
-                ' rather than keeping the old picture. Image.FromFile keeps the file open while
-                ' the image is in use.
+                ' The image is cleared before loading, so if the load throws, the box stays empty
+                ' rather than keeping the old picture. Reading the file's bytes leaves it unlocked.
                 Me.Image = Nothing
-                Me.Image = Image.FromFile(open.FileName)
+                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(open.FileName)))
             Catch ex As Exception
                 ' Could not load the image - probably related to Windows file system permissions.
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             End Try
         End If
+        open.Dispose()
     End Sub
     Sub btnCut_click()
         ClearImage()

@@ -149,8 +149,8 @@ Namespace CustomControls
 #Region "Controls"
         ''' <summary>
         ''' The old picture is cleared before loading. If the file cannot be read, the box is left
-        ''' empty and the error is shown. Image.FromFile keeps the file locked for as long as the
-        ''' loaded image lives.
+        ''' empty and the error is shown. The image is read from the file's bytes, so the file is
+        ''' not kept locked.
         ''' </summary>
         Public Sub btnAquire_click()
             Dim openFileDialog = New System.Windows.Forms.OpenFileDialog()
@@ -158,11 +158,12 @@ Namespace CustomControls
             If openFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Try
                     Me.Image = Nothing
-                    Me.Image = Image.FromFile(openFileDialog.FileName)
+                    Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(openFileDialog.FileName)))
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             End If
+            openFileDialog.Dispose()
         End Sub
 
         Public Sub btnCut_click()

@@ -140,14 +140,15 @@ Public Class PictureBoxGallanex
         loadImage.Filter = "Image Files(*.jpg; *.jpeg; *.gif; *.bmp)|*.jpg; *.jpeg; *.gif; *.bmp"
         If loadImage.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                ' The old image is dropped before loading. If FromFile throws, the control is left
-                ' with no image.
+                ' The old image is dropped before loading. If the load throws, the control is left
+                ' with no image. Loading from the file's bytes leaves the file unlocked.
                 Me.Image = Nothing
-                Me.Image = System.Drawing.Image.FromFile(loadImage.FileName)
+                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(loadImage.FileName)))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
+        loadImage.Dispose()
     End Sub
 
     Public Sub btnCut_click()

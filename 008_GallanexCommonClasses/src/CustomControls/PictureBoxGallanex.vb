@@ -152,18 +152,20 @@ Partial Public Class PictureBoxGallanex
     Sub btnAquire_click()
         Dim imgBrowserDialog As New System.Windows.Forms.OpenFileDialog
         ' The filter only limits the file extensions offered. A file whose content is not a valid
-        ' image still fails in FromFile and is reported by the Catch.
+        ' image still fails in FromStream and is reported by the Catch.
         imgBrowserDialog.Filter = "Image Files(*.jpg; *.jpeg; *.png; *.gif; *.bmp)|*.jpg; *.jpeg; *.png; *.gif; *.bmp"
         If imgBrowserDialog.ShowDialog = DialogResult.OK Then
             Try
-                ' The old image is cleared first, so if FromFile throws, the box is left empty
-                ' rather than showing the old picture.
+                ' The old image is cleared first, so if the load throws, the box is left empty
+                ' rather than showing the old picture. Loading from the file's bytes leaves the
+                ' file unlocked.
                 Me.Image = Nothing
-                Me.Image = Image.FromFile(imgBrowserDialog.FileName)
+                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(imgBrowserDialog.FileName)))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
+        imgBrowserDialog.Dispose()
     End Sub
     Sub btnCut_click()
         ClearImage()
