@@ -153,7 +153,7 @@ Namespace CustomControls
 		Private Sub ColorButtonGallanex_ButtonClick(sender As Object, e As EventArgs)
 			Try
 				' ValueColor reads this field, not the base selected colour, so the stored value
-				' changes only here or through the ValueColor setter.
+				' changes only here, on a colour change or through the ValueColor setter.
 				_Color = ColorPicker.SelectedColor
 
 			Catch ex As Exception
@@ -165,7 +165,7 @@ Namespace CustomControls
 
 		Private Sub Me_Changed() Handles MyBase.SelectedColorChanged
 			Try
-
+				_Color = Me.SelectedColor
 			Catch ex As Exception
 				Throw ex
 			End Try

@@ -180,7 +180,7 @@ Public ReadOnly Property ACTPropertyName() As Object
     Private Sub Me_Changed() Handles Me.SelectedColorChanged
 
         Try
-
+            _Color = Me.SelectedColor
 
         Catch ex As Exception : Throw ex
         End Try

@@ -168,8 +168,8 @@ Namespace CustomControls
 
         Private Sub ColorButtonGallanex_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
             Try
-                ' _Color follows the picker only when the button is clicked. On an error it is
-                ' logged and the previous colour is kept.
+                ' _Color follows the picker when the button is clicked and when the colour
+                ' changes. On an error it is logged and the previous colour is kept.
                 _Color = ColorPicker.SelectedColor
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "ColorButtonGallanex_ButtonClick")
@@ -180,7 +180,7 @@ Namespace CustomControls
         Private Sub Me_Changed() Handles MyBase.SelectedColorChanged
 
             Try
-
+                _Color = Me.SelectedColor
 
             Catch ex As Exception
                 Throw ex
