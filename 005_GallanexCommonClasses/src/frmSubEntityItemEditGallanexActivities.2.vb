@@ -452,21 +452,21 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 ' Links are copied only when the list is present and non-empty. An empty or
                 ' missing list leaves the item's current links untouched. Current is late bound
                 ' under Option Strict Off, so setContacts is resolved at run time.
-                If Not ContactList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
+                If Not ContactList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If Not ContactList.Count = 0 Then
                         Me.EntityBindingSource.Current.setContacts(ContactList)
                     End If
                 End If
 
                 Dim oCompanyList As CompanyList = Activities.GetCompanies(Me.HostFramework, Me.ActivityTemplate)
-                If Not oCompanyList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
+                If Not oCompanyList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If Not oCompanyList.Count = 0 Then
                         Me.EntityBindingSource.Current.setCompanies(oCompanyList)
                     End If
                 End If
 
                 Dim oGroupList As GroupList = Activities.GetGroups(Me.HostFramework, Me.ActivityTemplate)
-                If Not oGroupList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
+                If Not oGroupList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If Not oGroupList.Count = 0 Then
                         Me.EntityBindingSource.Current.setGroups(oGroupList)
                     End If
@@ -474,7 +474,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                 Dim oOpportunityList As OpportunityList = Activities.GetOpportunities(Me.HostFramework, Me.ActivityTemplate)
                 If System.Reflection.Assembly.GetEntryAssembly().GetName().Version > New Version(12, 0, 0, 0) Then
-                    If Not oOpportunityList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing Then
+                    If Not oOpportunityList Is Nothing AndAlso Not Me.EntityBindingSource Is Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                         If Not oOpportunityList.Count = 0 Then
                             Me.EntityBindingSource.Current.setOpportunities(oOpportunityList)
                         End If
@@ -612,21 +612,21 @@ Public Sub New(ByVal HostApplication As ActApplication _
             FormLayoutSync = Nothing
 
             ContactList = Activities.GetContacts(Me.HostFramework, Me.Activity)
-            If Not ContactList Is Nothing Then
+            If Not ContactList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                 If Not ContactList.Count = 0 Then
                     Me.EntityBindingSource.Current.setContacts(ContactList)
                 End If
             End If
 
             Dim oCompanyList As CompanyList = Activities.GetCompanies(Me.HostFramework, Me.Activity)
-            If Not oCompanyList Is Nothing Then
+            If Not oCompanyList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                 If Not oCompanyList.Count = 0 Then
                     Me.EntityBindingSource.Current.setCompanies(oCompanyList)
                 End If
             End If
 
             Dim oGroupList As GroupList = Activities.GetGroups(Me.HostFramework, Me.Activity)
-            If Not oGroupList Is Nothing Then
+            If Not oGroupList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                 If Not oGroupList.Count = 0 Then
                     Me.EntityBindingSource.Current.setGroups(oGroupList)
                 End If
@@ -636,7 +636,7 @@ Public Sub New(ByVal HostApplication As ActApplication _
             ' This is the same strict version check as in the template constructor, so
             ' opportunities attach only above 12.0.0.0.
             If System.Reflection.Assembly.GetEntryAssembly().GetName().Version > New Version(12, 0, 0, 0) Then
-                If Not oOpportunityList Is Nothing Then
+                If Not oOpportunityList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If Not oOpportunityList.Count = 0 Then
                         Me.EntityBindingSource.Current.setOpportunities(oOpportunityList)
                     End If

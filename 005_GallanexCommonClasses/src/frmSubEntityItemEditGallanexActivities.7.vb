@@ -189,10 +189,9 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             Try
                 'landscape
-                If PreferencesNetwork.GetValue("QuickPrintLandscape") = String.Empty Then PreferencesNetwork.SetValue("QuickPrintLandscape", "TRUE")
-                ' The first print handler to run stores the default for this shared preference.
-                ' This handler seeds TRUE while usrBtnPrint_Click seeds FALSE, so the stored value
-                ' depends on which print ran first. If reading the preference fails, the page
+                If PreferencesNetwork.GetValue("QuickPrintLandscape") = String.Empty Then PreferencesNetwork.SetValue("QuickPrintLandscape", "FALSE")
+                ' The first print handler to run stores the default for this shared preference,
+                ' FALSE here as in usrBtnPrint_Click. If reading the preference fails, the page
                 ' stays portrait.
                 bPrintLandscape = IIf(PreferencesNetwork.GetValue("QuickPrintLandscape") = "TRUE", True, False)
             Catch ex As Exception
@@ -215,14 +214,15 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Dim cBack As System.Drawing.Color = BackColor
             BackColor = Color.White
 
-            Application.DoEvents()
-            PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-
-            ' These restore steps run only when Print returns normally. If it throws, the catch
-            ' below skips them.
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            usrPanelNavBar.Visible = True
-            BackColor = cBack
+            Try
+                Application.DoEvents()
+                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                ' These restore steps run whether or not Print throws.
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                usrPanelNavBar.Visible = True
+                BackColor = cBack
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
@@ -281,6 +281,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                 Dim oDialog As New Common.DocEngine.frmDialogPrintEntity(HostApplication, HostFramework, Utilities.GallanexEnumorators.EntityViewMode.Open, Utilities.GallanexEnumorators.EntityTabMode.Details, ACTData.ACTTableName.TBL_ACTIVITY, String.Empty, dRow, EntityBindingSource.Current, EntityManager, ParentEntityItem, ParentEntityManager, CustomEntities, CustomEntityManager, Activity, Nothing, Contact, Company, Group, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
                 oDialog.ShowDialog()
+                oDialog.Dispose()
             Else
                 Dim oMargins As New System.Drawing.Printing.Margins(30, 30, 30, 30)
                 PrintForm1.PrinterSettings.DefaultPageSettings.Margins = oMargins
@@ -294,12 +295,14 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Dim cBack As System.Drawing.Color = BackColor
                 BackColor = Color.White
 
-                Application.DoEvents()
-                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                usrPanelNavBar.Visible = True
-                BackColor = cBack
+                Try
+                    Application.DoEvents()
+                    PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+                Finally
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    usrPanelNavBar.Visible = True
+                    BackColor = cBack
+                End Try
             End If
 
         Catch ex As Exception

@@ -231,8 +231,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 #End Region
 #Region " UI Save - Quick Print _BtnQuickPrintClick "
     ''' <summary>
-    ''' When QuickPrintLandscape is unset it is stored as TRUE here, but as FALSE in
-    ''' usrBtnPrint_Click. Whichever runs first fixes the stored value.
+    ''' When QuickPrintLandscape is unset it is stored as FALSE here, as in
+    ''' usrBtnPrint_Click.
     ''' </summary>
     Private Sub BtnQuickPrintClick_Click(sender As Object, e As EventArgs) Handles usrPanelNavBar.BtnQuickPrintClick
 
@@ -241,7 +241,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             ' Preference errors are ignored, and Landscape stays False.
             Try
-                If PreferencesNetwork.GetValue("QuickPrintLandscape") = String.Empty Then PreferencesNetwork.SetValue("QuickPrintLandscape", "TRUE")
+                If PreferencesNetwork.GetValue("QuickPrintLandscape") = String.Empty Then PreferencesNetwork.SetValue("QuickPrintLandscape", "FALSE")
                 Landscape = IIf(PreferencesNetwork.GetValue("QuickPrintLandscape") = "TRUE", True, False)
             Catch ex As Exception
 
@@ -268,16 +268,17 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             ' Lets the hidden controls and the new background repaint before PrintForm captures
             ' the window.
-            Application.DoEvents()
-            PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+            Try
+                Application.DoEvents()
+                PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
+                Me.usrPanelNavBar.Visible = True
 
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
-            Me.usrPanelNavBar.Visible = True
-
-
-            Me.BackColor = backgroundcolor
+                Me.BackColor = backgroundcolor
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
@@ -383,6 +384,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                                                                   0,
                                                                                   Nothing)
                 oEntityDialog.ShowDialog()
+                oEntityDialog.Dispose()
             Else
 
 
@@ -401,15 +403,17 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Dim backgroundcolor As System.Drawing.Color = Me.BackColor
                 Me.BackColor = Color.White
 
-                Application.DoEvents()
-                PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+                Try
+                    Application.DoEvents()
+                    PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+                Finally
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                        ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    End If
+                    Me.usrPanelNavBar.Visible = True
 
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                End If
-                Me.usrPanelNavBar.Visible = True
-
-                Me.BackColor = backgroundcolor
+                    Me.BackColor = backgroundcolor
+                End Try
             End If
 
         Catch ex As Exception
@@ -506,6 +510,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             oHistoryType = New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.All)
             Dim oHistoryDialog As New Gallanex.Common.Views.frmRecordHistoryExtended(Me.HostApplication, HostApplication.ActFramework, PreferencesNetwork, oHistoryType, EntityBindingSource.Current.GetContacts(Nothing), EntityBindingSource.Current.GetOpportunities(Nothing), oHistory, "")
             oHistoryDialog.ShowDialog(Me)
+            oHistoryDialog.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "usrBtnHistory_Click")
         End Try
@@ -518,6 +523,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
             Dim oFormRecur As New frmActivityRecurrence(HostApplication, HostFramework, Activity)
             oFormRecur.ShowDialog()
+            oFormRecur.Dispose()
             ' The label is refreshed whatever the dialog returns.
             UpdateRecurranceText()
 
@@ -561,6 +567,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             If oFormInvite.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Activity.Organizer = HostFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(oFormInvite.GetOrganizeUserId())
             End If
+            oFormInvite.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "BtnInviteClick_Click")
         End Try
@@ -584,6 +591,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                     If ActivityTemplate IsNot Nothing Then ActivityTemplate.Resources.Add(oResource)
                 Next
             End If
+            oFormResources.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "BtnResourcesClick_Click")
         End Try
@@ -1151,26 +1159,24 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 Dim oOpportunities As Act.Framework.Opportunities.OpportunityList
 
 
-                ' This form requires a current record. There is no Nothing check, unlike the
-                ' template constructor, and an exception here skips the rest of the block,
-                ' including SetBinding.
+                ' Each list is copied onto the current record only when there is one.
                 If Not ContactList Is Nothing Then
                     If ContactList.Count <> 0 Then
-                        EntityBindingSource.Current.setContacts(ContactList)
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then EntityBindingSource.Current.setContacts(ContactList)
                     End If
                 End If
 
                 oCompanyList = Activities.GetCompanies(Me.HostFramework, Me.Activity)
                 If Not oCompanyList Is Nothing Then
                     If oCompanyList.Count <> 0 Then
-                        EntityBindingSource.Current.setCompanies(oCompanyList)
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then EntityBindingSource.Current.setCompanies(oCompanyList)
                     End If
                 End If
 
                 oGroupList = Activities.GetGroups(Me.HostFramework, Me.Activity)
                 If Not oGroupList Is Nothing Then
                     If oGroupList.Count <> 0 Then
-                        EntityBindingSource.Current.setGroups(oGroupList)
+                        If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then EntityBindingSource.Current.setGroups(oGroupList)
                     End If
                 End If
 
@@ -1178,7 +1184,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 If System.Reflection.Assembly.GetEntryAssembly.GetName().Version > New Version(12, 0, 0, 0) Then
                     If Not oOpportunities Is Nothing Then
                         If oOpportunities.Count <> 0 Then
-                            EntityBindingSource.Current.setOpportunities(oOpportunities)
+                            If EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then EntityBindingSource.Current.setOpportunities(oOpportunities)
                         End If
                     End If
                 End If
@@ -1219,9 +1225,10 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
         UpdateNavBar()
 
-        ' The math formulas for opening run before SetPosition. ShowEntityDialog runs them again.
+        ' The math formulas for opening run before SetPosition. ShowEntityDialog then skips them.
         Try
             CalculateMathFunctions(MathMode.FormOpen)
+            FormOpenMathDone = True
         Catch ex As Exception
             LogError.Write(ex, "CalculateMathFunctions:MathMode.FormOpen")
         End Try
@@ -1254,13 +1261,12 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 #Region " Form - Methods - Commands - ShowEntityDialog "
     ''' <summary>
     ''' The form is owned by the host window when HostFramework is set. The math formulas for
-    ''' opening run here as well as in the activity constructor, so for a form shown this way they
-    ''' run twice.
+    ''' opening run here unless the activity constructor has already run them.
     ''' </summary>
     Public Function ShowEntityDialog() As DialogResult
         Try
             ' PROBLEM WHEN OPENED THROUGH SCHEDULER
-            CalculateMathFunctions(MathMode.FormOpen)
+            If Not FormOpenMathDone Then CalculateMathFunctions(MathMode.FormOpen)
 
             If Not HostFramework Is Nothing Then
                 Return ShowDialog(CType(HostApplication, Windows.Forms.Form))
@@ -1927,7 +1933,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
     ''' <summary>
     ''' This form is hidden while the designer runs modally. It then closes with Ignore, and the
     ''' Closing handler saves it because Ignore is not Cancel. Any other exception from the designer
-    ''' is ignored.
+    ''' is logged.
     ''' </summary>
     Private Sub OpenDesigner()
         Try
@@ -2075,8 +2081,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
         Return SaveChanges()
     End Function
     ''' <summary>
-    ''' Save order: validate, send the optional invitation, copy the unbound controls into the
-    ''' activity, check the times, update the entity record, then update the activity or template.
+    ''' Save order: validate, copy the unbound controls into the activity, send the optional
+    ''' invitation, check the times, update the entity record, then update the activity or template.
     ''' Returns True only when all of these finish. Any exception returns False, and out-of-memory
     ''' also shows a message.
     ''' </summary>
@@ -2093,9 +2099,13 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             End If
 
 
-            ' The invitation is built before SaveActivityFields copies the controls into the
-            ' activity. It therefore carries the Regarding, times and lead minutes the activity
-            ' held before this save's edits. Every save that gets past validation while
+            Dim oControl As Control
+            For Each oControl In Me.Controls
+                SaveActivityFields(oControl)
+            Next
+
+            ' The invitation is built after SaveActivityFields copies the controls into the
+            ' activity, so it carries this save's edits. Every save that gets past validation while
             ' sendInvitation1 is checked creates another invite, including saves made by the
             ' navigation buttons.
             Try
@@ -2119,7 +2129,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                 ListOfAttendeesEmails = ListOfAttendeesEmails & ac.EMailAddress
                             Next
                             Regarding = Activity.Regarding.ToString
-                            Location = "Remote"
+                            Location = Activity.Location
                             StartDate = Activity.StartTime
                             EndDate = Activity.EndTime
                             Alarm = Activity.LeadMinutes
@@ -2131,7 +2141,7 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                             ' invite is sent and the save carries on.
                             ListOfAttendeesEmails = ActivityTemplate.ActivityContacts.Item(0).EmailAddress
                             Regarding = ActivityTemplate.Regarding.ToString
-                            Location = "Remote"
+                            Location = ActivityTemplate.Location
                             StartDate = ActivityTemplate.StartTime
                             EndDate = ActivityTemplate.EndTime
                             Alarm = ActivityTemplate.LeadMinutes
@@ -2147,11 +2157,6 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Catch ex As Exception
 
             End Try
-
-            Dim oControl As Control
-            For Each oControl In Me.Controls
-                SaveActivityFields(oControl)
-            Next
 
             ' This check runs after the control values have been copied into the activity. When it
             ' fails, those values stay on the activity object, but neither the entity record nor
@@ -2205,6 +2210,10 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
     ''' The calendar math DataSet, shared by the formula overloads.
     ''' </summary>
     Private oDSMathFunctions As DataSet = Nothing
+    ''' <summary>
+    ''' Set once the math formulas for opening have run for this form.
+    ''' </summary>
+    Private FormOpenMathDone As Boolean = False
 
     Public Enum MathMode
         FieldChanged

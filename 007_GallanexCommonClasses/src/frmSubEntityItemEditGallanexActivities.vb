@@ -359,21 +359,21 @@ Public Class frmSubEntityItemEditGallanexActivities
                 ' setContacts and the similar calls below are resolved by late binding at run
                 ' time.
                 Me.ContactList = Activities.GetContacts(Me.HostFramework, Me.Activity)
-                If Not Me.ContactList Is Nothing Then
+                If Not Me.ContactList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If Me.ContactList.Count <> 0 Then
                         Me.EntityBindingSource.Current.setContacts(Me.ContactList)
                     End If
                 End If
 
                 Dim lCompanyList As CompanyList = Activities.GetCompanies(Me.HostFramework, Me.Activity)
-                If Not lCompanyList Is Nothing Then
+                If Not lCompanyList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If lCompanyList.Count <> 0 Then
                         Me.EntityBindingSource.Current.setCompanies(lCompanyList)
                     End If
                 End If
 
                 Dim lGroupList As GroupList = Activities.GetGroups(Me.HostFramework, Me.Activity)
-                If Not lGroupList Is Nothing Then
+                If Not lGroupList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                     If lGroupList.Count <> 0 Then
                         Me.EntityBindingSource.Current.setGroups(lGroupList)
                     End If
@@ -382,7 +382,7 @@ Public Class frmSubEntityItemEditGallanexActivities
                 Dim lOpporutnityList As OpportunityList = Activities.GetOpportunities(Me.HostFramework, Me.Activity)
 
                 If System.Reflection.Assembly.GetEntryAssembly().GetName.Version > New Version("12.0.0.0") Then
-                    If Not lOpporutnityList Is Nothing Then
+                    If Not lOpporutnityList Is Nothing AndAlso Me.EntityBindingSource IsNot Nothing AndAlso Me.EntityBindingSource.Current IsNot Nothing Then
                         If lOpporutnityList.Count <> 0 Then
                             Me.EntityBindingSource.Current.setOpportunities(lOpporutnityList)
                         End If
@@ -1599,6 +1599,7 @@ Public Class frmSubEntityItemEditGallanexActivities
 
 
                 lfrmDialogPrintGallanex.ShowDialog()
+                lfrmDialogPrintGallanex.Dispose()
 
                 '-----------------------------------------------------
             Else
@@ -1624,13 +1625,15 @@ Public Class frmSubEntityItemEditGallanexActivities
                 ' form repaint before the capture.
                 Application.DoEvents()
 
-                Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
-
-                If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
-                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                End If
-                Me.usrPanelNavBar.Visible = True
-                Me.BackColor = lColor
+                Try
+                    Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+                Finally
+                    If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then
+                        ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    End If
+                    Me.usrPanelNavBar.Visible = True
+                    Me.BackColor = lColor
+                End Try
             End If
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")

@@ -330,26 +330,26 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 Dim LayoutSync As New Gallanex.UI.Designer.FormLayoutSync(CType(Me, System.Windows.Forms.Form), Me.DLYLayoutFileName, True)
                 LayoutSync = Nothing
                 ContactList = Gallanex.Common.Classes.Activities.GetContacts(HostFramework, Activity)
-                If ContactList IsNot Nothing Then
+                If ContactList IsNot Nothing AndAlso EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                     If ContactList.Count Then
                         EntityBindingSource.Current.setContacts(ContactList)
                     End If
                 End If
                 Dim ACTCompanies As Act.Framework.Companies.CompanyList = Gallanex.Common.Classes.Activities.GetCompanies(HostFramework, Activity)
-                If ACTCompanies IsNot Nothing Then
+                If ACTCompanies IsNot Nothing AndAlso EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                     If ACTCompanies.Count Then
                         EntityBindingSource.Current.setCompanies(ACTCompanies)
                     End If
                 End If
                 Dim ACTGroups As Act.Framework.Groups.GroupList = Gallanex.Common.Classes.Activities.GetGroups(HostFramework, Activity)
-                If ACTGroups IsNot Nothing Then
+                If ACTGroups IsNot Nothing AndAlso EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                     If ACTGroups.Count Then
                         EntityBindingSource.Current.setGroups(ACTGroups)
                     End If
                 End If
                 Dim ACTOpportunities As Act.Framework.Opportunities.OpportunityList = Gallanex.Common.Classes.Activities.GetOpportunities(HostFramework, Activity)
                 If Reflection.Assembly.GetEntryAssembly().GetName().Version > New Version(12, 0, 0, 0) Then
-                    If ACTOpportunities IsNot Nothing Then
+                    If ACTOpportunities IsNot Nothing AndAlso EntityBindingSource IsNot Nothing AndAlso EntityBindingSource.Current IsNot Nothing Then
                         If ACTOpportunities.Count Then
                             EntityBindingSource.Current.setOpportunities(ACTOpportunities)
                         End If
@@ -1717,6 +1717,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 End If
                 Dim PrintForm As New frmDialogPrintEntity(Me.HostApplication, Me.HostFramework, GallanexEnumorators.EntityViewMode.Activity, GallanexEnumorators.EntityTabMode.None, Gallanex.Common.Classes.ACTData.ACTTableName.TBL_Activity, String.Empty, DRMe, EntityBindingSource.Current, Me.EntityManager, Me.ParentEntityItem, Me.ParentEntityManager, EntityQuickView, EntityGroup, Me.Activity, Nothing, chkContact, chkCompany, chkGroup, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
                 PrintForm.ShowDialog()
+                PrintForm.Dispose()
             Else
                 ' Margins are in hundredths of an inch, so 30 on each side is 0.3 inch.
                 Dim mMarginPrint As New System.Drawing.Printing.Margins(30, 30, 30, 30)
@@ -1726,8 +1727,8 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 PrintForm1.PrintAction = Drawing.Printing.PrintAction.PrintToPreview
                 PrintForm1.PrinterSettings.DefaultPageSettings.Landscape = bLandscape
                 ' The nav bar and designer toolbar are hidden and the background turned white so
-                ' they stay out of the captured client area. They are restored after Print
-                ' returns.
+                ' they stay out of the captured client area. They are restored after Print,
+                ' even when it fails.
                 usrPanelNavBar.Visible = False
                 usrPanelNavBar.Visible = False
                 If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
@@ -1737,13 +1738,16 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 Me.BackColor = Color.White
                 ' Lets the hidden controls and the new back colour repaint before PrintForm
                 ' captures the form image.
-                Application.DoEvents()
-                PrintForm1.Print(CType(Me, Form), Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                End If
-                usrPanelNavBar.Visible = True
-                Me.BackColor = oldBackColor
+                Try
+                    Application.DoEvents()
+                    PrintForm1.Print(CType(Me, Form), Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+                Finally
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                        ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    End If
+                    usrPanelNavBar.Visible = True
+                    Me.BackColor = oldBackColor
+                End Try
             End If
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
