@@ -45,11 +45,8 @@ Partial Public Class Activities
 
             Select Case CurrentActivityFieldDescriptor.ACTFieldType
                 Case FieldDataType.DateTime
-                    ' This conversion sits outside the inner Try, so a value CDate cannot convert
-                    ' reaches the outer handler and is reported as ACTFieldNotFound rather than as
-                    ' an empty result.
-                    dateTimeValue = CDate(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
                     Try
+                        dateTimeValue = CDate(CurrentActivityFieldDescriptor.GetValue(CurrentActivity))
                         ' DateTime.MinValue is treated as "no date" and ends up as the fallback
                         ' value.
                         If dateTimeValue = DateTime.MinValue Then

@@ -58,13 +58,11 @@ Partial Public Class Activities
 
                 'Select the propert action based on the ACT! field datatype 
                 Select Case FieldDescriptor.ACTFieldType
-                    ' Unlike the other date cases, this cast sits outside the inner Try. A
-                    ' value that CDate cannot convert escapes to the outer handler and becomes
-                    ' ACTFieldNotFound instead of yielding sEmptyReturnStringValue.
+                    ' As in the other date cases, a value that CDate cannot convert yields
+                    ' sEmptyReturnStringValue.
                     Case FieldDataType.BIGDATETIME
-                        ReturnedDateTimeValue = CDate(FieldDescriptor.GetValue(CurrentActivity))
-
                         Try
+                            ReturnedDateTimeValue = CDate(FieldDescriptor.GetValue(CurrentActivity))
                             'compare against minvalue
                             If ReturnedDateTimeValue = DateTime.MinValue Then
                                 ReturnString = ""
@@ -250,15 +248,17 @@ Partial Public Class Activities
                 If ReturnString = String.Empty Then ReturnString = sEmptyReturnStringValue
                 ' Every result passes through RTF.ConvertMEMOtoASC, including the caller's
                 ' empty value and the plain date and number strings. A new RichTextBox is
-                ' created on each call.
-                ReturnString = RTF.ConvertMEMOtoASC(ReturnString, New RichTextBox)
+                ' created on each call and disposed after it.
+                Using rtfBox As New RichTextBox
+                    ReturnString = RTF.ConvertMEMOtoASC(ReturnString, rtfBox)
+                End Using
 
                 Return ReturnString
             End If
         Catch ex As Exception
             ' Every failure in the body ends up here, including the ACTFieldNotFound thrown at
-            ' 49 and 55, any error from the RTF conversion, and the BIGDATETIME cast. Callers
-            ' therefore see "field not found" for any error, never the underlying exception.
+            ' 49 and 55 and any error from the RTF conversion. Callers therefore see "field not
+            ' found" for any error, never the underlying exception.
             Throw New ACTFieldNotFound("ACT field was not found: ", FieldName, "TBL_Activity")
         End Try
     End Function

@@ -35,11 +35,9 @@ Partial Public Class Activities
 
             Select Case oFieldDesc.ACTFieldType
                 Case FieldDataType.Date
-                    ' This cast sits outside the inner Try, so a failed Date conversion reaches
-                    ' the outer handler and surfaces as ACTFieldNotFound instead of falling back
-                    ' to the empty-value default.
-                    dTemp = CType(oFieldDesc.GetValue(CurrentActivity), DateTime)
+                    ' A failed Date conversion falls back to the empty-value default.
                     Try
+                        dTemp = CType(oFieldDesc.GetValue(CurrentActivity), DateTime)
                         ' Comparing a DateTime to Nothing tests for DateTime.MinValue, which is
                         ' also what a null field value becomes after CType, so unset dates merge
                         ' as the default text.
@@ -72,7 +70,7 @@ Partial Public Class Activities
                         If dTemp = Nothing Then
                             sReturn = ""
                         Else
-                            sReturn = dTemp.ToUniversalTime()
+                            sReturn = dTemp.ToString()
                         End If
                     Catch
 
@@ -236,9 +234,10 @@ Partial Public Class Activities
 
                     ' A RichTextBox is used only to parse the RTF and read back its plain Text,
                     ' dropping all formatting.
-                    Dim o As New RichTextBox
-                    o.Rtf = sReturn
-                    sReturn = o.Text()
+                    Using o As New RichTextBox
+                        o.Rtf = sReturn
+                        sReturn = o.Text()
+                    End Using
 
                 Else
                     sReturn = sReturn

@@ -58,10 +58,8 @@ Partial Public Class Activities
             ' sTableValue empty, so the caller gets the empty default rather than an exception.
             Select Case Field.ACTFieldType
                 Case FieldDataType.DateTime
-                    ' This cast sits outside the inner Try, so a failure here goes to the outer
-                    ' handler and becomes ACTFieldNotFound, unlike the other date branches.
-                    dTempValue = CType(Field.GetValue(CurrentActivity), DateTime)
                     Try
+                        dTempValue = CType(Field.GetValue(CurrentActivity), DateTime)
                         ' Comparing a DateTime with Nothing tests against its default, 1/1/0001
                         ' 00:00:00. An unset date, or a Nothing value cast to DateTime, therefore
                         ' shows as empty text.
@@ -261,9 +259,10 @@ Partial Public Class Activities
                 If sTableValue.StartsWith("{\rtf") Then
                     ' The control parses the RTF, and its Text property holds the content without
                     ' formatting codes.
-                    Dim rtb As New System.Windows.Forms.RichTextBox
-                    rtb.Rtf = sTableValue
-                    sTableValue = rtb.Text
+                    Using rtb As New System.Windows.Forms.RichTextBox
+                        rtb.Rtf = sTableValue
+                        sTableValue = rtb.Text
+                    End Using
                 Else
                     sTableValue = sTableValue
                 End If
