@@ -335,7 +335,7 @@ Public Shared Function LoadCalendarResourcesFromXML(HostFramework As ActFramewor
                 Dim drx = Rules.Tables("Rules").NewRow()
                 drx("Column2") = Resource.Name
                 drx("isEnabled") = True
-                drx("Key") = Resource.Key
+                drx("Key") = Resource.Name
                 drx("SortID") = SortID
                 Rules.Tables("Rules").Rows.Add(drx)
                 Dim dt As DataTable = Rules.Tables("Rules")
