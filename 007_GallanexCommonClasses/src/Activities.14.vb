@@ -49,8 +49,8 @@ Partial Public Class Activities
             Dim I As Integer
             Dim drow As DataRow
             Dim sortid As Integer = 1
-            ' A saved row is matched by comparing its Key with the user's Key as text. On a match
-            ' the Key is overwritten with the ContactId.
+            ' A saved row is matched by comparing its Key, as text, with the user's Key or
+            ' ContactId. On a match the Key is overwritten with the ContactId.
             For Each AvailUser As AvailUser In HostFramework.Activities.GetAvailUsers
                 bAdded = False
                 For Each drow In rTable.Tables(0).Rows
@@ -117,7 +117,7 @@ Partial Public Class Activities
     End Function
     ''' <summary>
     ''' Same merge as for users, applied to teams. Rows are matched by team ID and removed when no
-    ''' team has the same label.
+    ''' team has the same label or ID.
     ''' </summary>
     Public Shared Function LoadCalendarAvailTeamsFromXML(ByVal HostFramework As ActFramework, ByVal FileName As String) As Gallanex.Common.GridEx.Rules
         Dim rTable As New Gallanex.Common.GridEx.Rules
@@ -294,7 +294,7 @@ Partial Public Class Activities
             SortCriteria(0) = New Act.Shared.Collections.SortCriteria(LastNameFld, ListSortDirection.Ascending)
             SortCriteria(1) = New Act.Shared.Collections.SortCriteria(FirstNameFld, ListSortDirection.Ascending)
 
-            Dim cpicker As New Act.UI.Contacts.ContactPickerDialog(CommonPlugin.ACTAPP, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
+            Using cpicker As New Act.UI.Contacts.ContactPickerDialog(CommonPlugin.ACTAPP, HostFramework.Contacts.GetContacts(SortCriteria), SelectedContacts)
             ' Adds the extra business columns to the picker's grid when the dialog is activated.
             AddHandler cpicker.Activated, AddressOf oformPicker_Activated
             cpicker.SelectedContactRequired = True
@@ -303,6 +303,7 @@ Partial Public Class Activities
             If cpicker.ShowDialog = DialogResult.OK Then
                 Return cpicker.SelectedContacts
             End If
+            End Using
             Return Nothing
         Catch ex As Exception
             Throw ex
@@ -345,12 +346,13 @@ Partial Public Class Activities
             If Activity Is Nothing = False Then
                 SelectedGroups = Activity.GetGroups
             End If
-            Dim oForm As New frmSelectGroupCompany(HostFramework, CStr(4))
+            Using oForm As New frmSelectGroupCompany(HostFramework, CStr(4))
             oForm.SelectedGroups = SelectedGroups
             oForm.SelectedEntityType = frmSelectGroupCompany.EntityType.groups
             If oForm.ShowDialog = DialogResult.OK Then
                 Return oForm.SelectedGroups
             End If
+            End Using
             Return Nothing
         Catch ex As Exception
             Throw ex
@@ -390,23 +392,25 @@ Partial Public Class Activities
             If Activity Is Nothing = False Then
                 SelectedCompanies = Activity.GetCompanies
             End If
-            Dim oForm As New frmSelectGroupCompany(HostFramework, CStr(3))
+            Using oForm As New frmSelectGroupCompany(HostFramework, CStr(3))
             oForm.SelectedCompanies = SelectedCompanies
             oForm.SelectedEntityType = frmSelectGroupCompany.EntityType.companies
             If oForm.ShowDialog = DialogResult.OK Then
                 Return oForm.SelectedCompanies
             End If
+            End Using
             Return Nothing
         Catch ex As Exception
             Throw ex
         End Try
     End Function
     ''' <summary>
-    ''' Runs on each Activated event of the contact picker, not only the first. It finds the grid
-    ''' named "listFromGrid" and adds the business address, phone, e-mail and category fields to its
-    ''' contact list.
+    ''' Runs on the first Activated event of the contact picker only, then detaches. It finds the
+    ''' grid named "listFromGrid" and adds the business address, phone, e-mail and category fields
+    ''' to its contact list.
     ''' </summary>
     Public Shared Sub oformPicker_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+        RemoveHandler DirectCast(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
         Dim listGrid As Object = ACTAPPFunctions.FindControlByName("listFromGrid", CType(sender, Control))
         Dim fieldDescriptor As ContactFieldDescriptor = CommonPlugin.ACTFM.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_LINE1", True)
         ' A field the database does not describe comes back as Nothing and is skipped.

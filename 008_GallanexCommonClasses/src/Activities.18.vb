@@ -599,7 +599,7 @@ Partial Public Class Activities
             ContactSort(1) = New Act.Shared.Collections.SortCriteria(ContactListField2, System.ComponentModel.ListSortDirection.Ascending)
 
 
-            Dim FormPicker As New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(ContactSort), clCL)
+            Using FormPicker As New ContactPickerDialog(HostApplication, HostFramework.Contacts.GetContacts(ContactSort), clCL)
 
             AddHandler FormPicker.Activated, AddressOf oformPicker_Activated
 
@@ -613,6 +613,7 @@ Partial Public Class Activities
             Else
                 Return Nothing
             End If
+            End Using
 
         Catch ex As Exception
             ecE = ex
@@ -679,7 +680,6 @@ Partial Public Class Activities
     Public Shared Function AddGroupsToActivity(ByVal HostFramework As ActFramework, ByVal Activity As Act.Framework.Activities.Activity) As Act.Framework.Groups.GroupList
         Try
 
-            Dim gfpPicker As frmSelectGroupCompany
             Dim glG As Act.Framework.Groups.GroupList = Nothing
 
             ' With no activity, glG stays Nothing and the dialog opens with no groups
@@ -690,7 +690,7 @@ Partial Public Class Activities
 
             End If
 
-            gfpPicker = New frmSelectGroupCompany(HostFramework, CStr(4))
+            Using gfpPicker As New frmSelectGroupCompany(HostFramework, CStr(4))
 
             gfpPicker.SelectedGroups = glG
 
@@ -705,6 +705,7 @@ Partial Public Class Activities
                 Return Nothing
 
             End If
+            End Using
 
         Catch ex As Exception
 
@@ -768,7 +769,6 @@ Partial Public Class Activities
 
         Try
 
-            Dim gfpPicker As frmSelectGroupCompany
             Dim glG As Act.Framework.Companies.CompanyList = Nothing
 
             If (Not Activity Is Nothing) Then
@@ -777,7 +777,7 @@ Partial Public Class Activities
 
             End If
 
-            gfpPicker = New frmSelectGroupCompany(HostFramework, CStr(3))
+            Using gfpPicker As New frmSelectGroupCompany(HostFramework, CStr(3))
 
             gfpPicker.SelectedCompanies = glG
 
@@ -792,6 +792,7 @@ Partial Public Class Activities
                 Return Nothing
 
             End If
+            End Using
 
 
         Catch ex As Exception

@@ -40,6 +40,7 @@ Partial Public Class Activities
 
         Try
             If Not CommonPlugin.ACTFM Is Nothing Then
+                RemoveHandler DirectCast(sender, System.Windows.Forms.Form).Activated, AddressOf oformPicker_Activated
                 Dim hostFramework = CommonPlugin.ACTFM
                 ' The picker must contain a control named "listFromGrid" whose DataSource is a
                 ' ContactList, otherwise the casts below throw.
