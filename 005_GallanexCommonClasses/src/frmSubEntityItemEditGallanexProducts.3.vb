@@ -183,12 +183,10 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                 Exit Sub
             End If
 
-            ' Cancel has already been confirmed by FormClosing, so the form closes without
-            ' saving.
+            ' Cancel closes without saving. FormClosing asks to confirm it and raises the close
+            ' event once confirmed.
             If Me.DialogResult = Windows.Forms.DialogResult.Cancel Then
                 e.Cancel = False
-                'Set OLE Object Hook
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
             'Standard flow
             ElseIf SaveChanges() = True Then
                 e.Cancel = False
@@ -245,6 +243,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
             If result = MSDialogResult.Yes Then
                 e.Cancel = False
+                'Set OLE Object Hook
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 Me.DialogResult = MSDialogResult.Cancel
                 'This call will clean up values for MathFunctions
                 Me.CalculateMathFunctions(MathMode.FormClose)

@@ -206,8 +206,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                 e.Cancel = True
                 Exit Sub
             ElseIf Me.DialogResult = DialogResult.Cancel Then
+                ' The close event is raised by FormClosing once the cancel is confirmed.
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
             Else
                 If SaveChanges() Then
                     e.Cancel = False
@@ -269,6 +269,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
             If ans = DialogResult.Yes Then
                 e.Cancel = False
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 Me.DialogResult = DialogResult.Cancel
                 CalculateMathFunctions(MathMode.FormClose)
             Else

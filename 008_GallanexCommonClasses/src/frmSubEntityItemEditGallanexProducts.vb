@@ -824,8 +824,8 @@ Public Class frmSubEntityItemEditGallanexProducts
                 e.Cancel = True
                 Exit Sub
             ElseIf Me.DialogResult = DialogResult.Cancel Then
+                ' The close event is raised by FormClosing once the cancel is confirmed.
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
             ElseIf SaveChanges() Then
                 e.Cancel = False
                 RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
@@ -875,6 +875,7 @@ Public Class frmSubEntityItemEditGallanexProducts
             End If
             If changefound = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 ' Close-time formulas also run on a confirmed cancel, without a save first.
                 CalculateMathFunctions(MathMode.FormClose)
