@@ -347,6 +347,7 @@ Partial Public Class usrSubEntityItemEditGallanex
             If Not File.Exists(CurrentLayoutFileName) Then
                 'It is still missing meaning we need to create the initial layout file
                 Dim DsDesigner As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, Me.FindForm, Me.EntityName, Me.HostApplication, Me.HostFramework, CustomSubEntity.GetCustomEntityDescriptor(Me.HostFramework, Me.EntityName), True, True)
+                DsDesigner.Dispose()
             End If
             If File.Exists(CurrentLayoutFileName) Then Return True
         Catch ex As Exception
@@ -519,6 +520,12 @@ Partial Public Class usrSubEntityItemEditGallanex
             'Do this so it will fall to the next line incase of error
             If Not CurrentLayoutFileExists(CurrentLayoutFileName) Then Throw New Exception("File is missing: " & CurrentLayoutFileName)
             Me.CurrentLayoutFileName = CurrentLayoutFileName
+            UnBindControls()
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Me.Controls(i).Dispose()
+            Next
+            Me.Controls.Clear()
+            BindingsControlsCompleted = False
             PopulateControls()
         Catch ex As Exception
             LogError.Write(ex, "usrSubEntityItemEditGallanex:PopulateControls " & CurrentLayoutFileName)
@@ -1069,8 +1076,8 @@ Partial Public Class usrSubEntityItemEditGallanex
                 ' only when it exists, is not already there, and the user agrees. The copy takes
                 ' effect after a restart.
                 If fileloadex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                    Dim MicrosoftFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & fileloadex.GetType().Assembly.ImageRuntimeVersion & "\" & fileloadex.FileName & ".dll"
-                    Dim ActPluginsFilePath As String = Application.StartupPath & "\Plugins\" & fileloadex.FileName & ".dll"
+                    Dim MicrosoftFilePath As String = "C:\Windows\Microsoft.NET\Framework\" & fileloadex.GetType().Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(fileloadex.FileName).Name & ".dll"
+                    Dim ActPluginsFilePath As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(fileloadex.FileName).Name & ".dll"
                     If System.IO.File.Exists(MicrosoftFilePath) Then
                         If Not System.IO.File.Exists(ActPluginsFilePath) Then
                             'Fix access to Microsoft files
@@ -1088,6 +1095,8 @@ Partial Public Class usrSubEntityItemEditGallanex
 
             Catch ex As Exception
                 LogError.Write(ex, "ToolKitDesigner.ShowDialog")
+            Finally
+                dsDesigner.Dispose()
             End Try
             oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(EntityName)
             LayoutChanged(CurrentLayoutFileName)
@@ -1204,15 +1213,16 @@ Partial Public Class usrSubEntityItemEditGallanex
     End Sub
 
     ''' <summary>
-    ''' After Remove, Current is whatever item now sits at that position, or Nothing. The event
-    ''' sender and the Update below therefore refer to that item, not the removed one.
+    ''' The removed item is kept for the event. After Remove, Current is whatever item now sits at
+    ''' that position, or Nothing, and the Update below refers to that item.
     ''' </summary>
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                Me.EntityBindingSource.Remove(Me.EntityBindingSource.Current)
-                Dim ce As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, ce)
+                Dim removedItem As Object = Me.EntityBindingSource.Current
+                Me.EntityBindingSource.Remove(removedItem)
+                Dim ce As New CustomEntityItemEventArgs(removedItem, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(removedItem, ce)
                 If Me.EntityBindingSource.Current IsNot Nothing Then
                     Me.EntityBindingSource.Current.Update()
                     UpdateNavBar()
@@ -1368,6 +1378,7 @@ Partial Public Class usrSubEntityItemEditGallanex
                                                                   Nothing, Nothing, cPrimaryContact, cPrimaryCompany, cPrimaryGroup, Me.PreferencesNetwork,
                                                                   Me.Preferences_Entity, 0, 0, 0)
             PrintEntity.ShowDialog()
+            PrintEntity.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try

@@ -340,7 +340,7 @@ Public Class usrSubEntityItemEditGallanex
                 Dim sdf As New Gallanex.UI.Designer.DesignerShell(CurrentLayoutFileName, Me.FindForm, ACTData.ACTTableName.TBL_CUSTOM, EntityName _
                                                                 , HostApplication, HostFramework, _
                                                                 CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName), True, True)
-
+                sdf.Dispose()
             End If
             If Not System.IO.File.Exists(CurrentLayoutFileName) Then
                 Return False
@@ -488,12 +488,12 @@ Public Class usrSubEntityItemEditGallanex
 
             Dim WorkingDirectory As String = GallanexEnumorators.GetPreferencePath() + "\" + GallanexEnumorators.GallanexSupportFolder + "Gallanex.UI.Toolkit\"
             Dim NetworkFolder As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString
+            If PreferencesNetwork Is Nothing Then Me.PreferencesNetwork = New Preferences_Impact(WorkingDirectory, NetworkFolder, HostFramework.CurrentDatabase)
             ' A shared folder that does not exist is replaced by the workgroup folder plus
             ' "\Gallanex\Toolkit\".
             If Not IO.Directory.Exists(Me.PreferencesNetwork.PreferenceFolderShared) Then
                 Me.PreferencesNetwork.PreferenceFolderShared = NetworkFolder + "\Gallanex\Toolkit\"
             End If
-            If PreferencesNetwork Is Nothing Then Me.PreferencesNetwork = New Preferences_Impact(WorkingDirectory, NetworkFolder, HostFramework.CurrentDatabase)
             If Me.Preferences_Entity Is Nothing Then Me.Preferences_Entity = New Preferences_View(WorkingDirectory, NetworkFolder, Me.HostFramework.CurrentDatabase, EntityName, Me.PreferencesNetwork.SharedPreferences, String.Empty)
         Catch ex As Exception
             Throw
@@ -505,7 +505,8 @@ Public Class usrSubEntityItemEditGallanex
 
     ''' <summary>
     ''' A missing file is logged and the current layout stays. Unlike the parameterless overload, no
-    ''' message is shown.
+    ''' message is shown. Otherwise the old controls are unbound and disposed and the new layout is
+    ''' bound.
     ''' </summary>
     Public Sub PopulateControls(ByVal CurrentLayoutFileName As String)
         Try
@@ -513,6 +514,12 @@ Public Class usrSubEntityItemEditGallanex
                 Throw New Exception("File is missing: " & CurrentLayoutFileName)
             End If
             Me.CurrentLayoutFileName = CurrentLayoutFileName
+            UnBindControls()
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Me.Controls(i).Dispose()
+            Next
+            Me.Controls.Clear()
+            BindingsControlsCompleted = False
             PopulateControls()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrSubEntityItemEditGallanex:PopulateControls " & CurrentLayoutFileName)
@@ -1101,6 +1108,8 @@ Public Class usrSubEntityItemEditGallanex
                 End If
             Catch ex As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex, "ToolKitDesigner.ShowDialog")
+            Finally
+                sform.Dispose()
             End Try
 
             ' The designer may have changed formulas, so the cached table is reloaded before the
@@ -1238,11 +1247,12 @@ Public Class usrSubEntityItemEditGallanex
                               MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
                               MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-                ' Remove shifts Current to a neighbouring item. The Delete event and the Update
-                ' below therefore act on the record now shown, not the one removed. On an empty
-                ' list neither happens.
-                Me.EntityBindingSource.Remove(Me.EntityBindingSource.Current)
-                RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing))
+                ' The removed record is kept for the Delete event. Remove shifts Current to a
+                ' neighbouring item, so the Update below acts on the record now shown; on an empty
+                ' list it does not happen.
+                Dim removedItem As Object = Me.EntityBindingSource.Current
+                Me.EntityBindingSource.Remove(removedItem)
+                RaiseEvent CustomSubEntityDelete(removedItem, New CustomEntityItemEventArgs(removedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing))
                 If Not Me.EntityBindingSource.Current Is Nothing Then
                     Me.EntityBindingSource.Current.Update()
                     UpdateNavBar()
@@ -1416,6 +1426,7 @@ Public Class usrSubEntityItemEditGallanex
                                                                              PreferencesNetwork, Preferences_Entity, _
                                                                              0, 0, 0)
             frmPrint.ShowDialog()
+            frmPrint.Dispose()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try

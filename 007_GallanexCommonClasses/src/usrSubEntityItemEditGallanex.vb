@@ -280,6 +280,7 @@ Public Class usrSubEntityItemEditGallanex
             If Not File.Exists(CurrentLayoutFileName) Then
                 Dim oDesigner As DesignerShell
                 oDesigner = New DesignerShell(CurrentLayoutFileName, FindForm(), EntityName, HostFramework, CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName), True, True)
+                oDesigner.Dispose()
             End If
 
             If File.Exists(CurrentLayoutFileName) Then
@@ -382,11 +383,11 @@ Public Class usrSubEntityItemEditGallanex
             End If
             Dim cPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\" & "\Gallanex.UI.Toolkit\"
             Dim SharedPath As String = Me.HostFramework.SupplementalFileManager.Workgroup.Path.ToString
-            If Not Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
-                PreferencesNetwork.PreferenceFolderShared = SharedPath & "\Gallanex\Toolkit\"
-            End If
             If PreferencesNetwork Is Nothing Then
                 PreferencesNetwork = New Preferences_Impact(cPath, SharedPath)
+            End If
+            If Not Directory.Exists(PreferencesNetwork.PreferenceFolderShared) Then
+                PreferencesNetwork.PreferenceFolderShared = SharedPath & "\Gallanex\Toolkit\"
             End If
             If Me.Preferences_Entity Is Nothing Then
                 Me.Preferences_Entity = New Preferences_View(cPath, SharedPath, Me.HostFramework.CurrentDatabase, EntityName, PreferencesNetwork.SharedPreferences, String.Empty)
@@ -411,6 +412,11 @@ Public Class usrSubEntityItemEditGallanex
                 Throw New System.Exception("File is missing: " & CurrentLayoutFileName)
             Else
                 Me.CurrentLayoutFileName = CurrentLayoutFileName
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
+                Next
+                Me.Controls.Clear()
+                BindingsControlsCompleted = False
                 PopulateControls()
             End If
         Catch ex As System.Exception
@@ -908,6 +914,8 @@ Public Class usrSubEntityItemEditGallanex
                     LogError.Write(ex, ex.Message)
                 End If
             Catch ex As Exception
+            Finally
+                oDesigner.Dispose()
             End Try
 
         Catch ex As Exception

@@ -303,7 +303,7 @@ End Property
                                 CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName), _
                                 True, _
                                 True)
-
+                designer.Dispose()
             End If
 
             If File.Exists(CurrentLayoutFileName) = False Then Return False
@@ -475,6 +475,12 @@ End Property
         Try
             If CurrentLayoutFileExists(CurrentLayoutFileName) = False Then Throw New Exception("File is missing: " & CurrentLayoutFileName)
             Me.CurrentLayoutFileName = CurrentLayoutFileName
+            UnBindControls()
+            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                Me.Controls(i).Dispose()
+            Next
+            Me.Controls.Clear()
+            BindingsControlsCompleted = False
             PopulateControls()
 
         Catch ex As Exception
@@ -1047,9 +1053,9 @@ End Property
                 Catch ex2 As System.IO.FileLoadException
                     If ex2.Message.Substring(0, 31) = "Could not load file or assembly" Then
                         Dim strFolder As String = "C:\Windows\Microsoft.NET\Framework\" & _
-                            ex2.GetType.Assembly.ImageRuntimeVersion & "\" & ex2.FileName & ".dll"
+                            ex2.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex2.FileName).Name & ".dll"
 
-                        Dim strLocalFile As String = Application.StartupPath & "\Plugins\" & ex2.FileName & ".dll"
+                        Dim strLocalFile As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex2.FileName).Name & ".dll"
 
                         If File.Exists(strFolder) = True Then
                             If File.Exists(strLocalFile) = False Then
@@ -1070,6 +1076,8 @@ End Property
                     End If
                 Catch ex As Exception
                     LogError.Write(ex, "ToolKitDesigner.ShowDialog")
+                Finally
+                    designer.Dispose()
                 End Try
 
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(EntityName)
@@ -1198,10 +1206,11 @@ End Property
         Try
 
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                Me.EntityBindingSource.Remove(Me.EntityBindingSource.Current)
+                Dim removedItem As Object = Me.EntityBindingSource.Current
+                Me.EntityBindingSource.Remove(removedItem)
 
-                Dim objEventArgsIn As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
-                RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, objEventArgsIn)
+                Dim objEventArgsIn As New CustomEntityItemEventArgs(removedItem, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
+                RaiseEvent CustomSubEntityDelete(removedItem, objEventArgsIn)
 
                 If Not Me.EntityBindingSource.Current Is Nothing Then
                     Me.EntityBindingSource.Current.Update()
@@ -1368,6 +1377,7 @@ End Property
                     oGallanexEntityList, oGallanexEntityManager, Nothing, Nothing, oContact, oCompany, oGroup, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
 
             frmPrint.ShowDialog()
+            frmPrint.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
