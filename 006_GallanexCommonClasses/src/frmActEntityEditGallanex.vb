@@ -1793,8 +1793,8 @@ Partial Public Class frmActEntityEditGallanex
                         ' Offers to copy the assembly named in the exception from the .NET
                         ' Framework folder into the Plugins folder. Nothing is copied if that file
                         ' is missing, the copy already exists or the user says No.
-                        Dim sFileName As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                        Dim sNonBlockingFileName = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                        Dim sFileName As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                        Dim sNonBlockingFileName = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
 
                         'Ask the user if they want to fix this issue.
                         If File.Exists(sFileName) = True Then

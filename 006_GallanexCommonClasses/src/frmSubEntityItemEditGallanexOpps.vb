@@ -48,6 +48,7 @@ Public Class frmSubEntityItemEditGallanexOpps
     Public Shared Event CustomSubEntityBeforeSave As CustomSubEntityEventHandler
     Public Shared Event CurrentSubItemChanged As CustomSubEntityEventHandler
     Public Shared Event CurrentFieldValidating As CustomSubEntityEventHandler
+    Public Shared Event CurrentFieldValidated As CustomSubEntityEventHandler
 
     ''' <summary>
     ''' Open and close raise these back to back: first the frmSubEntityItemEditGallanex event with
@@ -89,6 +90,13 @@ Public Class frmSubEntityItemEditGallanexOpps
     ''' </summary>
     Friend Shared _Activity As Act.Framework.Activities.Activity
     Private _RememberLastPosition As Boolean = True
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    Private Sub ResetAbortResult()
+        If Me.DialogResult = DialogResult.Abort Then Me.DialogResult = DialogResult.None
+    End Sub
 
     Private oDSMathFunctions As DataSet = Nothing
     Private CurrentLayoutFileName As String = String.Empty
@@ -469,7 +477,12 @@ Public Class frmSubEntityItemEditGallanexOpps
                 Using fs As New System.IO.FileStream(NetworkIconPath, System.IO.FileMode.Open)
                     oBitmap = Image.FromStream(fs)
                 End Using
-                Me.Icon = System.Drawing.Icon.FromHandle(oBitmap.GetHicon)
+                Dim hIcon As IntPtr = oBitmap.GetHicon
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
+                End Using
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                oBitmap.Dispose()
             End If
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
@@ -893,12 +906,17 @@ Public Class frmSubEntityItemEditGallanexOpps
 
             'Confirm overwrite for no save options
             If CType(Me.EntityBindingSource.Current, Act.Framework.MutableEntities.MutableEntity).HasChanges Then
-                ' Yes becomes OK, which takes the OK branch below. That branch runs FormClose
-                ' formulas but does not call SaveChanges.
+                ' Yes saves and becomes OK, which takes the OK branch below; a failed save keeps
+                ' the window open.
                 result = MessageBox.Show("Save changes?", Me.EntityName, MessageBoxButtons.YesNo)
                 Select Case result
                     Case DialogResult.Yes
                         Me.DialogResult = DialogResult.OK
+                        If Not SaveChanges() Then
+                            Me.DialogResult = DialogResult.None
+                            e.Cancel = True
+                            Exit Sub
+                        End If
                     Case DialogResult.No
                         Me.DialogResult = DialogResult.Cancel
                 End Select
@@ -984,7 +1002,8 @@ Public Class frmSubEntityItemEditGallanexOpps
     ''' <remarks></remarks>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Handles the same Closing event as the handler above and acts only on a Cancel result.
-        ' Answering No sets Abort, which the other handler treats as a request to stay open.
+        ' Answering No sets Abort, which the other handler treats as a request to stay open;
+        ' Abort is cleared once this close is over, so a later close is handled again.
         If Me.DialogResult = DialogResult.Cancel Then
 
             Dim result As DialogResult = DialogResult.Yes
@@ -1009,6 +1028,7 @@ Public Class frmSubEntityItemEditGallanexOpps
             Else
                 e.Cancel = True
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
     End Sub
@@ -1420,13 +1440,9 @@ Public Class frmSubEntityItemEditGallanexOpps
         Dim oImpactEventArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
         RaiseEvent CurrentFieldValidating(sender, oImpactEventArgs)
     End Sub
-    ''' <summary>
-    ''' Raises the same CurrentFieldValidating event as cControl_Validating, so subscribers see it
-    ''' again after a control validates.
-    ''' </summary>
     Public Sub cControl_Validated(sender As Object, e As System.EventArgs)
         Dim oImpactEventArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
-        RaiseEvent CurrentFieldValidating(sender, oImpactEventArgs)
+        RaiseEvent CurrentFieldValidated(sender, oImpactEventArgs)
     End Sub
 #End Region
 
@@ -1656,8 +1672,8 @@ Public Class frmSubEntityItemEditGallanexOpps
                     ' When the framework folder has the assembly and Plugins does not, the user
                     ' may copy it into Plugins, which takes effect after a restart.
                     If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
-                        Dim sMicrosoftFile As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                        Dim sInstallFile As String = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                        Dim sMicrosoftFile As String = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                        Dim sInstallFile As String = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
 
                         If System.IO.File.Exists(sMicrosoftFile) Then
                             If Not System.IO.File.Exists(sInstallFile) Then
@@ -1839,13 +1855,13 @@ Public Class frmSubEntityItemEditGallanexOpps
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 
-                ' After Remove, Current is the neighbouring record, so CustomSubEntityDelete
-                ' receives that record, not the deleted one. When no record is left, the window
-                ' closes.
-                EntityBindingSource.Remove(EntityBindingSource.Current)
+                ' The removed record is kept, so CustomSubEntityDelete receives it. When no record
+                ' is left, the window closes.
+                Dim deletedItem As Object = EntityBindingSource.Current
+                EntityBindingSource.Remove(deletedItem)
 
-                Dim oImpactEventArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(Me.EntityBindingSource.Current, oImpactEventArgs)
+                Dim oImpactEventArgs As New CustomEntityItemEventArgs(deletedItem, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(deletedItem, oImpactEventArgs)
 
                 If EntityBindingSource.Current Is Nothing Then
                     Me.Close()
@@ -1909,6 +1925,7 @@ Public Class frmSubEntityItemEditGallanexOpps
 #Region " Navigation "
 
     Private Sub BtnQuickPrintClick_Click(sender As Object, e As EventArgs) Handles usrPanelNavBar.BtnQuickPrintClick
+        Dim oldColor As Color = Me.BackColor
         Try
             Dim bLandsScape As Boolean = False
             Try
@@ -1935,18 +1952,17 @@ Public Class frmSubEntityItemEditGallanexOpps
 
             usrPanelNavBar.Visible = False
             If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
-            Dim oldColor As Color = Me.BackColor
             Me.BackColor = Color.White
 
             ' Lets the hidden controls and new colour repaint before the client area is captured.
             Application.DoEvents()
             Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
-
+        Catch ex As Exception
+            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
+        Finally
             If Not ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
             usrPanelNavBar.Visible = True
             Me.BackColor = oldColor
-        Catch ex As Exception
-            LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
     End Sub
 
@@ -2109,8 +2125,8 @@ Public Class frmSubEntityItemEditGallanexOpps
 
                 Me.UnBindControls()
 
-                For Each cControl As Control In Me.Controls
-                    cControl.Dispose()
+                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+                    Me.Controls(i).Dispose()
                 Next
 
                 Me.Controls.Clear()

@@ -898,8 +898,8 @@ Public Class usrSubEntityItemEditGallanex
                 If ex.Message.Substring(0, 31) = "Could not load file or assembly" Then
                     Dim MsFrameworkFileName As String
                     Dim PlugInFileName As String
-                    MsFrameworkFileName = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & ex.FileName & ".dll"
-                    PlugInFileName = Application.StartupPath & "\Plugins\" & ex.FileName & ".dll"
+                    MsFrameworkFileName = "C:\Windows\Microsoft.NET\Framework\" & ex.GetType.Assembly.ImageRuntimeVersion & "\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
+                    PlugInFileName = Application.StartupPath & "\Plugins\" & New System.Reflection.AssemblyName(ex.FileName).Name & ".dll"
                     If System.IO.File.Exists(MsFrameworkFileName) Then
                         If Not System.IO.File.Exists(PlugInFileName) Then
                             If MessageBox.Show("ERROR: Could not load file or assembly: " & ex.FileName & vbCr & "Microsoft framework files access was denied." & vbCr & vbCr & "Do you want to correct this other plug-ins behavior?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
