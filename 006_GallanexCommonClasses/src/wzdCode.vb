@@ -176,15 +176,14 @@ Public Class wzdCode
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim stBuilder As StringBuilder = GenerateCannedRoutineFieldValue()
-        If stBuilder IsNot Nothing Then RTFCodeEdit.Text = stBuilder.ToString
+        If stBuilder IsNot Nothing AndAlso stBuilder.Length > 0 Then RTFCodeEdit.Text = stBuilder.ToString
     End Sub
 
     Private Function GenerateCannedRoutineFieldValue() As StringBuilder
         Try
             Dim wordingBuilder As New StringBuilder
 
-            ' When the language is "C#", nothing is appended. The builder comes back
-            ' empty, so the click clears the editor.
+            ' When the language is "C#", nothing is appended and the editor is left as it is.
             If Preferences.GetValue("MathFormula.Language") <> "C#" Then
 
                 wordingBuilder.Append("'--------------------------------------------------" + vbCrLf)
