@@ -193,8 +193,8 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
 
     ''' <summary>
     ''' Both this handler and FormClosing handle Closing, and both write e.Cancel, so whichever
-    ''' runs last decides whether the form closes. FormClosing leaves DialogResult.Abort when
-    ''' the user declines to discard changes.
+    ''' runs last decides whether the form closes. FormClosing sets DialogResult.Abort for that
+    ''' close when the user declines to discard changes.
     ''' </summary>
     Private Sub frmEntitytItemEditGallanex_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
 
@@ -275,10 +275,15 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
             Else
                 e.Cancel = True
                 Me.DialogResult = DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
 
         End If
 
+    End Sub
+
+    Private Sub ResetAbortResult()
+        If DialogResult = DialogResult.Abort Then DialogResult = DialogResult.None
     End Sub
 
     Public Sub UnBindControls()

@@ -863,7 +863,8 @@ Public Class frmSubEntityItemEditGallanexProducts
     ''' <summary>
     ''' Applies only to a Cancel result. ConfirmCancel is written as FALSE the first time it reads
     ''' empty, so the prompt appears only after the preference is set to TRUE. Declining sets Abort,
-    ''' which the other Closing handler turns into a form that stays open.
+    ''' which the other Closing handler turns into a form that stays open; Abort is cleared once this
+    ''' close is over, so a later close is handled again.
     ''' </summary>
     Private Sub FormClosing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         If Me.DialogResult = DialogResult.Cancel Then
@@ -882,8 +883,13 @@ Public Class frmSubEntityItemEditGallanexProducts
             Else
                 e.Cancel = True
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ResetAbortResult))
             End If
         End If
+    End Sub
+
+    Private Sub ResetAbortResult()
+        If DialogResult = Windows.Forms.DialogResult.Abort Then DialogResult = Windows.Forms.DialogResult.None
     End Sub
 
     Sub UnBindControls()

@@ -66,8 +66,8 @@ Namespace CustomControlsWeb
             Set(ByVal Value As String)
                 ' The setter expects "left, top", for example "10, 20", which gives Left 10px and
                 ' Top 20px. A value with no comma throws ArgumentOutOfRangeException.
-                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 
@@ -764,8 +764,8 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal Value As String)
                 ' Same "left, top" format as ACTUsersDropDown.Location. A comma is required.
-                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
         <Browsable(False)> _
