@@ -390,9 +390,6 @@ Public Class frmSubEntityItemEditGallanex
     End Sub
 #End Region
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     Private Sub ResetAbortResult()
         If Me.DialogResult = Windows.Forms.DialogResult.Abort Then Me.DialogResult = Windows.Forms.DialogResult.None
     End Sub
@@ -508,11 +505,7 @@ Public Class frmSubEntityItemEditGallanex
                 Using myFileStream As New FileStream(IconFileName, FileMode.Open)
                     myBitMap = CType(System.Drawing.Image.FromStream(myFileStream), System.Drawing.Bitmap)
                 End Using
-                Dim hIcon As IntPtr = myBitMap.GetHicon()
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
-                End Using
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                Me.Icon = Gallanex.Common.Utilities.Images.ConvertBitmaptoIcon(myBitMap)
                 myBitMap.Dispose()
             End If
         Catch ex As Exception

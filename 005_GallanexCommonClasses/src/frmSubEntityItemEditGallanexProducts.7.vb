@@ -213,8 +213,7 @@ Partial Public Class frmSubEntityItemEditGallanexProducts
                                 ' Rounded the same way as a string result.
                                 dtResults = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                             Else
-                                ' Other values that are not strings are cut at the first ".", so
-                                ' 7.9 becomes 7 and -7.9 becomes -7.
+                                ' Other values that are not strings are cut at the first ".".
                                 If objResults.ToString.IndexOf(".") <> -1 Then
                                     dtResults = CType(objResults.ToString.Substring(0, objResults.ToString.IndexOf(".")), Int32)
                                 Else

@@ -275,7 +275,7 @@ Public Class ACTData
     End Enum
 
     ''' <summary>
-    ''' Returns the internal name for a table type. Only eleven members have their own case.
+    ''' Returns the internal name for a table type.
     ''' </summary>
     Public Shared Function GetTableName(ByVal ACTDatabasesType As ACTTableName) As String
         Try

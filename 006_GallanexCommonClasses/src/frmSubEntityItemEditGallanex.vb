@@ -463,9 +463,6 @@ Public Class frmSubEntityItemEditGallanex
     Private _RememberLastPosition As Boolean = True
     Private _NeedToRefreshList As Boolean = False
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     Private Sub ResetAbortResult()
         If DialogResult = Windows.Forms.DialogResult.Abort Then DialogResult = Windows.Forms.DialogResult.None
     End Sub
@@ -565,11 +562,7 @@ Public Class frmSubEntityItemEditGallanex
                 Using bmpStream As New IO.FileStream(icoGallanex, IO.FileMode.Open)
                     customBmp = CType(Image.FromStream(bmpStream), Bitmap)
                 End Using
-                Dim hIcon As IntPtr = customBmp.GetHicon
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
-                End Using
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                Me.Icon = Gallanex.Common.Utilities.Images.ConvertBitmaptoIcon(customBmp)
                 customBmp.Dispose()
             End If
         Catch ex As Exception

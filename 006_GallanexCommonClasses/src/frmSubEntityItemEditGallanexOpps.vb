@@ -91,9 +91,6 @@ Public Class frmSubEntityItemEditGallanexOpps
     Friend Shared _Activity As Act.Framework.Activities.Activity
     Private _RememberLastPosition As Boolean = True
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     Private Sub ResetAbortResult()
         If Me.DialogResult = DialogResult.Abort Then Me.DialogResult = DialogResult.None
     End Sub
@@ -477,11 +474,7 @@ Public Class frmSubEntityItemEditGallanexOpps
                 Using fs As New System.IO.FileStream(NetworkIconPath, System.IO.FileMode.Open)
                     oBitmap = Image.FromStream(fs)
                 End Using
-                Dim hIcon As IntPtr = oBitmap.GetHicon
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
-                End Using
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                Me.Icon = Gallanex.Common.Utilities.Images.ConvertBitmaptoIcon(oBitmap)
                 oBitmap.Dispose()
             End If
         Catch ex As Exception

@@ -622,9 +622,7 @@ Public Class wzdDropdownCascade
             aryVisibleFields.Remove(field)
             aryVisibleFields.Insert(index - 1, field)
             FillVisibleList()
-            If index >= 1 Then
-                lbVisible.SelectedIndex = index - 1
-            End If
+            lbVisible.SelectedIndex = index - 1
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsSQL:uiBtnMoveUp_Click")
         End Try

@@ -588,19 +588,13 @@ Public Class frmSubEntityItemEditGallanex
                 Using fs As New System.IO.FileStream(iconFileNameAndPath, IO.FileMode.Open)
                     bmp = CType(Bitmap.FromStream(fs), Bitmap)
                 End Using
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
-                End Using
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                Me.Icon = Gallanex.Common.Utilities.Images.ConvertBitmaptoIcon(bmp)
                 bmp.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSubEntityItemEditGallanex:Icon.FromHandle")
         End Try
     End Sub
-    <System.Runtime.InteropServices.DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
     Private Compiler As Gallanex.Common.Utilities.CompilerDynamicVB
     ''' <summary>
     ''' Public entry point for callers. The argument is not used.

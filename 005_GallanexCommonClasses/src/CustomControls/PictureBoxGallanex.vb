@@ -117,7 +117,7 @@ Public Class PictureBoxGallanex
                 ' The image is cleared before loading, so if the load throws, the box stays empty
                 ' rather than keeping the old picture. Reading the file's bytes leaves it unlocked.
                 Me.Image = Nothing
-                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(open.FileName)))
+                Me.Image = Gallanex.Common.Utilities.Images.ConvertBytesToImage(System.IO.File.ReadAllBytes(open.FileName))
             Catch ex As Exception
                 ' Could not load the image - probably related to Windows file system permissions.
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Hand)

@@ -158,7 +158,7 @@ Namespace CustomControls
             If openFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Try
                     Me.Image = Nothing
-                    Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(openFileDialog.FileName)))
+                    Me.Image = Gallanex.Common.Utilities.Images.ConvertBytesToImage(System.IO.File.ReadAllBytes(openFileDialog.FileName))
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try

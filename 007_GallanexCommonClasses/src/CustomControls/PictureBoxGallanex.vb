@@ -143,7 +143,7 @@ Public Class PictureBoxGallanex
                 ' The old image is dropped before loading. If the load throws, the control is left
                 ' with no image. Loading from the file's bytes leaves the file unlocked.
                 Me.Image = Nothing
-                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(loadImage.FileName)))
+                Me.Image = Gallanex.Common.Utilities.Images.ConvertBytesToImage(System.IO.File.ReadAllBytes(loadImage.FileName))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try

@@ -22,7 +22,6 @@ Public Class ButtonDynamicGallanex
         Private _ACTBindable As Boolean = True
         Private _isEnabled As Boolean = True
         Private _isVisible As Boolean = True
-        Private _tooltip As String = String.Empty
 
         Private _ACTisRemovable As Boolean = True
         Private _ACTFieldType As FieldDataType

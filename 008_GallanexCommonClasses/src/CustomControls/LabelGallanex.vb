@@ -3,8 +3,7 @@ Imports Act.Framework.CustomEntities
 
 Namespace CustomControls
 ''' <summary>
-''' Label with ACT! field, access and removability settings. LabelText keeps its caption apart from
-''' later Text changes.
+''' Label with ACT! field, access and removability settings. LabelText follows Text.
 ''' </summary>
 <ToolboxBitmap(GetType(System.Windows.Forms.Label))> _
 Public Class LabelGallanex : Inherits System.Windows.Forms.Label

@@ -160,7 +160,7 @@ Partial Public Class PictureBoxGallanex
                 ' rather than showing the old picture. Loading from the file's bytes leaves the
                 ' file unlocked.
                 Me.Image = Nothing
-                Me.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(imgBrowserDialog.FileName)))
+                Me.Image = Gallanex.Common.Utilities.Images.ConvertBytesToImage(System.IO.File.ReadAllBytes(imgBrowserDialog.FileName))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
