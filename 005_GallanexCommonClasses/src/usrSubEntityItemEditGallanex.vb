@@ -519,17 +519,25 @@ Partial Public Class usrSubEntityItemEditGallanex
         Try
             'Do this so it will fall to the next line incase of error
             If Not CurrentLayoutFileExists(CurrentLayoutFileName) Then Throw New Exception("File is missing: " & CurrentLayoutFileName)
-            Me.CurrentLayoutFileName = CurrentLayoutFileName
-            UnBindControls()
-            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                Me.Controls(i).Dispose()
-            Next
-            Me.Controls.Clear()
-            BindingsControlsCompleted = False
-            PopulateControls()
+            ReplaceLayoutControls(CurrentLayoutFileName)
         Catch ex As Exception
             LogError.Write(ex, "usrSubEntityItemEditGallanex:PopulateControls " & CurrentLayoutFileName)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores the layout's name, unbinds and disposes the current controls and builds the layout's.
+    ''' The name is stored first, so it stays the new file even if the build fails.
+    ''' </summary>
+    Private Sub ReplaceLayoutControls(ByVal LayoutFileNameAndPath As String)
+        Me.CurrentLayoutFileName = LayoutFileNameAndPath
+        UnBindControls()
+        For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(i).Dispose()
+        Next
+        Me.Controls.Clear()
+        BindingsControlsCompleted = False
+        PopulateControls()
     End Sub
 
     Friend Sub PopulateControls()
@@ -1430,20 +1438,7 @@ Partial Public Class usrSubEntityItemEditGallanex
             'Validate the layout and file name
             If Not CurrentLayoutFileExists(LayoutFileNameAndPath) Then Exit Sub
             Cursor.Current = Cursors.WaitCursor
-            ' The name is stored before loading, so it stays the new file even if PopulateControls
-            ' fails below.
-            CurrentLayoutFileName = LayoutFileNameAndPath
-
-            'Find all controls
-            UnBindControls()
-
-            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                Me.Controls(i).Dispose()
-            Next
-            Me.Controls.Clear()
-            BindingsControlsCompleted = False
-            'Current Layout 
-            PopulateControls()
+            ReplaceLayoutControls(LayoutFileNameAndPath)
 
             NavBarAdd()
             UpdateNavBar()

@@ -513,17 +513,25 @@ Public Class usrSubEntityItemEditGallanex
             If Not CurrentLayoutFileExists(CurrentLayoutFileName) Then
                 Throw New Exception("File is missing: " & CurrentLayoutFileName)
             End If
-            Me.CurrentLayoutFileName = CurrentLayoutFileName
-            UnBindControls()
-            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                Me.Controls(i).Dispose()
-            Next
-            Me.Controls.Clear()
-            BindingsControlsCompleted = False
-            PopulateControls()
+            ReplaceLayoutControls(CurrentLayoutFileName)
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "usrSubEntityItemEditGallanex:PopulateControls " & CurrentLayoutFileName)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores the layout's name, unbinds and disposes the current controls and builds the layout's.
+    ''' The name is stored first, so it stays the new file even if the build fails.
+    ''' </summary>
+    Private Sub ReplaceLayoutControls(ByVal LayoutFileNameAndPath As String)
+        Me.CurrentLayoutFileName = LayoutFileNameAndPath
+        UnBindControls()
+        For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(i).Dispose()
+        Next
+        Me.Controls.Clear()
+        BindingsControlsCompleted = False
+        PopulateControls()
     End Sub
 
     Friend Sub PopulateControls()
@@ -1544,17 +1552,7 @@ Public Class usrSubEntityItemEditGallanex
             If CurrentLayoutFileExists(LayoutFileNameAndPath) = False Then Exit Sub
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-            Me.CurrentLayoutFileName = LayoutFileNameAndPath
-
-            UnBindControls()
-
-            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                Me.Controls(i).Dispose()
-            Next
-            Me.Controls.Clear()
-
-            BindingsControlsCompleted = False
-            PopulateControls()
+            ReplaceLayoutControls(LayoutFileNameAndPath)
             NavBarAdd()
             UpdateNavBar()
 

@@ -474,18 +474,26 @@ End Property
     Public Sub PopulateControls(ByVal CurrentLayoutFileName As String)
         Try
             If CurrentLayoutFileExists(CurrentLayoutFileName) = False Then Throw New Exception("File is missing: " & CurrentLayoutFileName)
-            Me.CurrentLayoutFileName = CurrentLayoutFileName
-            UnBindControls()
-            For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                Me.Controls(i).Dispose()
-            Next
-            Me.Controls.Clear()
-            BindingsControlsCompleted = False
-            PopulateControls()
+            ReplaceLayoutControls(CurrentLayoutFileName)
 
         Catch ex As Exception
             LogError.Write(ex, "usrSubEntityItemEditGallanex:PopulateControls " & CurrentLayoutFileName)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores the layout's name, unbinds and disposes the current controls and builds the layout's.
+    ''' The name is stored first, so it stays the new file even if the build fails.
+    ''' </summary>
+    Private Sub ReplaceLayoutControls(ByVal LayoutFileNameAndPath As String)
+        Me.CurrentLayoutFileName = LayoutFileNameAndPath
+        UnBindControls()
+        For i As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(i).Dispose()
+        Next
+        Me.Controls.Clear()
+        BindingsControlsCompleted = False
+        PopulateControls()
     End Sub
     Friend Sub PopulateControls()
         Dim oFormLayoutSync As Gallanex.UI.Designer.FormLayoutSync
@@ -1428,15 +1436,7 @@ End Property
             If CurrentLayoutFileExists(LayoutFileNameAndPath) = True Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                CurrentLayoutFileName = LayoutFileNameAndPath
-                UnBindControls()
-                For i As Integer = Me.Controls.Count - 1 To 0 Step -1
-                    Me.Controls(i).Dispose()
-                Next
-
-                Me.Controls.Clear()
-                Me.BindingsControlsCompleted = False
-                PopulateControls()
+                ReplaceLayoutControls(LayoutFileNameAndPath)
                 NavBarAdd()
                 UpdateNavBar()
 
