@@ -30,7 +30,7 @@ Inherits System.Web.UI.WebControls.DropDownList
     <Browsable(False)> _
     Public Property Size() As String
         Get
-            Return Style.Item("Height") & ", " + Style.Item("Width")
+            Return Replace(Style.Item("Width"), "px", "") & ", " + Replace(Style.Item("Height"), "px", "")
         End Get
         Set(ByVal value As String)
             ' Expects "width, height". For example, "200, 21" sets Width to 200px and Height to
@@ -57,7 +57,7 @@ Inherits System.Web.UI.WebControls.DropDownList
     <Browsable(False)> _
     Public Property [Font]() As String
         Get
-            Return Me.Style.Item("Font")
+            Return CStr(Me.ViewState("Font"))
         End Get
         Set(ByVal value As String)
             'Converts the font style from a string to a font.
@@ -70,21 +70,27 @@ Inherits System.Web.UI.WebControls.DropDownList
             'Applys the font properties
             Style.Item("font-family") = fnt.Name
             Style.Item("font-size") = fnt.Size.ToString & "pt"
-            ' Entries are written only for flags that are set. A regular font leaves any weight,
-            ' style or decoration from an earlier assignment in place.
+            ' Each entry is set from its flag, so a regular font clears any weight, style or
+            ' decoration left by an earlier assignment.
             If fnt.Bold Then
                 Style.Item("font-weight") = "700"
+            Else
+                Style.Remove("font-weight")
             End If
             If fnt.Italic Then
                 Style.Item("font-style") = "italic"
+            Else
+                Style.Remove("font-style")
             End If
+            Style.Remove("text-decoration")
             If fnt.Underline Then
                 Style.Item("text-decoration") = "underline"
             End If
-            ' Checked after Underline, so a font with both styles renders only as line-through.
+            ' Added to Underline, so a font with both styles renders both lines.
             If fnt.Strikeout Then
-                Style.Item("text-decoration") = "line-through"
+                Style.Item("text-decoration") = (Style.Item("text-decoration") & " line-through").Trim
             End If
+            Me.ViewState("Font") = value
         End Set
     End Property
 
@@ -469,7 +475,7 @@ Inherits System.Web.UI.WebControls.DropDownList
             e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
         End If
 
-        If Not Enabled Then
+        If Not isVisible Then
             e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
         End If
 

@@ -33,7 +33,7 @@ Public Class DropDownListTabGallanex
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Replace(Style("Width"), "px", "") & ", " & Replace(Style("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 ' Expects "width, height": the part before the first comma is the width and the
@@ -64,7 +64,7 @@ Public Class DropDownListTabGallanex
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Style("Font")
+                Return CStr(ViewState("Font"))
 
             End Get
             Set(ByVal Value As String)
@@ -76,22 +76,28 @@ Public Class DropDownListTabGallanex
                 newFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value)
                 Style("font-family") = newFont.Name
                 Style("font-size") = newFont.Size.ToString & "pt"
-                ' Style flags are only ever added and never removed, so a later plain font keeps
-                ' the weight, italics or decoration of an earlier one.
+                ' Each style flag is written or removed, so a later plain font drops the weight,
+                ' italics or decoration of an earlier one.
                 If newFont.Bold = True Then
                     Style("font-weight") = "700"
+                Else
+                    Style.Remove("font-weight")
                 End If
                 If newFont.Italic = True Then
                     Style("font-style") = "italic"
+                Else
+                    Style.Remove("font-style")
                 End If
+                Style.Remove("text-decoration")
                 If newFont.Underline = True Then
                     Style("text-decoration") = "underline"
                 End If
-                ' Underline and strikeout share text-decoration. When both are set, line-through
-                ' wins because it is written last.
+                ' Underline and strikeout share text-decoration. When both are set, it holds both
+                ' lines.
                 If newFont.Strikeout = True Then
-                    Style("text-decoration") = "line-through"
+                    Style("text-decoration") = (Style("text-decoration") & " line-through").Trim
                 End If
+                ViewState("Font") = Value
 
             End Set
         End Property
