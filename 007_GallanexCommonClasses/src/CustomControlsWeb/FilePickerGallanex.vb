@@ -195,7 +195,7 @@ Public Class FilePickerGallanex
 
     Private Sub TextBoxFilePicker_ButtonClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim frmFileOpen As New OpenFileDialog
+            Using frmFileOpen As New OpenFileDialog
             If frmFileOpen.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 'Ask the user if they want to link the file to the activity/contact.
@@ -217,6 +217,7 @@ Public Class FilePickerGallanex
                 End If
 
             End If
+            End Using
 
         Catch ex As Exception
             ' Failures from either dialog are logged and never raised to the caller.

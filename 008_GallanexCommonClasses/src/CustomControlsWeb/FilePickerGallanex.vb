@@ -206,7 +206,7 @@ Public Class FilePickerGallanex
         Private Sub TextBoxFilePicker_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
             Try
 
-                Dim dialog As New OpenFileDialog
+                Using dialog As New OpenFileDialog
                 ' Cancelling the dialog changes nothing.
                 If dialog.ShowDialog() = DialogResult.OK Then
                     ' The attach question is asked only when ACTAskToLink is True. Otherwise
@@ -224,6 +224,7 @@ Public Class FilePickerGallanex
                     End If
 
                 End If
+                End Using
             Catch ex As Exception
                 ' Errors from either dialog are logged and swallowed, so the click never raises an
                 ' exception.
