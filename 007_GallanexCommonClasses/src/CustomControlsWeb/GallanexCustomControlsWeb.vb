@@ -55,7 +55,7 @@ Namespace CustomControlsWeb
         <Browsable(False)>
         Public Property Size As String
             Get
-                Return Me.Style.Item("Height") & ", " & Me.Style.Item("Width")
+                Return Replace(Me.Style.Item("Width"), "px", "") & ", " & Replace(Me.Style.Item("Height"), "px", "")
             End Get
             Set(value As String)
                 ' The text after the comma becomes the height and the text before it becomes the
@@ -81,7 +81,7 @@ Namespace CustomControlsWeb
         <Browsable(False)>
         Public Property Font As String
             Get
-                Return Me.Style.Item("Font")
+                Return CStr(Me.ViewState("Font"))
             End Get
             Set(value As String)
                 Dim objSize As System.Drawing.Font
@@ -102,6 +102,8 @@ Namespace CustomControlsWeb
                 ' Underline and strikeout both write text-decoration. When a font has both, the
                 ' later line wins and only line-through is kept.
                 If objSize.Strikeout Then : Me.Style.Item("text-decoration") = "line-through" : End If
+                Me.ViewState("Font") = value
+                objSize.Dispose()
             End Set
         End Property
         ''' <summary>
@@ -166,14 +168,15 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
+                End If
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps exactly one handler when the same source is
                     ' assigned more than once.
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
                     AddHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
-                ElseIf Not _EntityBindingSource Is Nothing Then
-                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
                 End If
             End Set
         End Property
@@ -342,7 +345,7 @@ Namespace CustomControlsWeb
             If Me.Enabled = False Then
                 e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
             End If
-            If Me.Enabled = False Then
+            If Me.isVisible = False Then
                 e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
             End If
         End Sub
@@ -428,7 +431,7 @@ Namespace CustomControlsWeb
         <Browsable(False)>
         Public Property Size As String
             Get
-                Return Me.Style.Item("Height") & ", " & Me.Style.Item("Width")
+                Return Replace(Me.Style.Item("Width"), "px", "") & ", " & Replace(Me.Style.Item("Height"), "px", "")
             End Get
             Set(value As String)
                 Me.Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim + "px"
@@ -448,7 +451,7 @@ Namespace CustomControlsWeb
         <Browsable(False)>
         Public Property Font As String
             Get
-                Return Me.Style.Item("Font")
+                Return CStr(Me.ViewState("Font"))
             End Get
             Set(value As String)
                 Dim objSize As System.Drawing.Font
@@ -462,6 +465,8 @@ Namespace CustomControlsWeb
                 If objSize.Italic Then : Me.Style.Item("font-style") = "italic" : End If
                 If objSize.Underline Then : Me.Style.Item("text-decoration") = "underline" : End If
                 If objSize.Strikeout Then : Me.Style.Item("text-decoration") = "line-through" : End If
+                Me.ViewState("Font") = value
+                objSize.Dispose()
             End Set
         End Property
         ''' <summary>
@@ -567,7 +572,13 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then
+                    RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 _EntityBindingSource = value
+                If Not value Is Nothing Then
+                    AddHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
             End Set
         End Property
         <Browsable(False)>
@@ -764,7 +775,7 @@ Namespace CustomControlsWeb
             If Me.Enabled = False Then
                 e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
             End If
-            If Me.Enabled = False Then
+            If Me.isVisible = False Then
                 e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
             End If
         End Sub
