@@ -60,7 +60,7 @@ Public Class GroupBoxDotNetGallanex
     <System.ComponentModel.Browsable(False)> _
       Public Property Size() As String
         Get
-            Return Me.Style("Height") + ", " + Me.Style("Width")
+            Return Replace(Me.Style("Width"), "px", "") + ", " + Replace(Me.Style("Height"), "px", "")
         End Get
         Set(ByVal value As String)
             ' Same format as the drop-down: "width, height", so "300, 150" gives Width "300px" and
@@ -93,13 +93,14 @@ Public Class GroupBoxDotNetGallanex
             fontDes = CType(fontConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
             Me.Style("font-family") = fontDes.Name
-            ' The size text follows the current culture's decimal mark.
-            Me.Style("font-size") = fontDes.Size.ToString() & "pt"
-            If fontDes.Bold Then Me.Style("font-weight") = "700"
-            If fontDes.Italic Then Me.Style("font-style") = "italic"
+            ' The size text always uses a period as decimal mark.
+            Me.Style("font-size") = fontDes.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            If fontDes.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+            If fontDes.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+            Me.Style.Remove("text-decoration")
             If fontDes.Underline Then Me.Style("text-decoration") = "underline"
-            ' Overwrites underline when both flags are set. Style keys set earlier are never
-            ' cleared.
+            ' Overwrites underline when both flags are set. Style keys for unset flags are
+            ' removed.
             If fontDes.Strikeout Then Me.Style("text-decoration") = "line-through"
 
         End Set

@@ -62,7 +62,7 @@ Public Class GroupBoxDotNetGallanex
     <Browsable(False)> _
   Public Property Size() As String
         Get
-            Return Me.Style.Item("Height") + ", " + Me.Style.Item("Width")
+            Return Replace(Me.Style.Item("Width"), "px", "") + ", " + Replace(Me.Style.Item("Height"), "px", "")
         End Get
         Set(ByVal Value As String)
 
@@ -101,14 +101,19 @@ Public Class GroupBoxDotNetGallanex
             ' 8pt".
             newfont = CType(tc.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value), System.Drawing.Font)
             Me.Style.Item("font-family") = newfont.Name
-            Me.Style.Item("font-size") = newfont.Size.ToString + "pt"
+            Me.Style.Item("font-size") = newfont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
 
             If newfont.Bold Then
                 Me.Style.Item("font-weight") = "700"
+            Else
+                Me.Style.Remove("font-weight")
             End If
             If newfont.Italic Then
                 Me.Style.Item("font-style") = "italic"
+            Else
+                Me.Style.Remove("font-style")
             End If
+            Me.Style.Remove("text-decoration")
             If newfont.Underline Then
                 Me.Style.Item("text-decoration") = "underline"
             End If
