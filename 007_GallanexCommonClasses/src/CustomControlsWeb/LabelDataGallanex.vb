@@ -252,6 +252,7 @@ Public Property ACTBindable() As Boolean
                 ' At design time no handler is attached.
                 If Me.DesignMode = False Then
                     If Me.EntityBindingSource Is Nothing = False Then
+                        RemoveHandler Me.EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                         AddHandler Me.EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                     End If
                 End If
@@ -294,14 +295,15 @@ Public Class UnknownControl
     <BrowsableAttribute(False)> _
     Public Property Size() As String
         Get
-            Return Me.Style("Height") & ", " & Me.Style("Width")
+            Return Me.Style("Width") & ", " & Me.Style("Height")
         End Get
         Set(ByVal Value As String)
             ' Input is "width, height". The text before the first comma becomes Width, the text
             ' after it becomes Height, and each gets "px". For example, "120, 40" sets Width to
-            ' "120px" and Height to "40px", and the getter then returns "40px, 120px". Without a
+            ' "120px" and Height to "40px", and the getter then returns "120px, 40px". Without a
             ' comma, Height is set first and the Width line then throws
             ' ArgumentOutOfRangeException.
+            Value = Value.Replace("px", "")
             Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
             Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
         End Set
