@@ -21,7 +21,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Property Size As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Replace(Style("Width"), "px", "") & ", " & Replace(Style("Height"), "px", "")
             End Get
 
             Set(value As String)
@@ -59,13 +59,14 @@ Namespace CustomControlsWeb
                 ' font-weight 700.
                 aFont = convert.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
                 Style("font-family") = aFont.Name
-                Style("font-size") = aFont.Size.ToString & "pt"
+                Style("font-size") = aFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
                 If aFont.Bold Then Style("font-weight") = "700"
                 If aFont.Italic Then Style("font-style") = "italic"
                 If aFont.Underline Then Style("text-decoration") = "underline"
                 ' Underline and Strikeout both write text-decoration, so a font with both ends up
                 ' with line-through only. These style entries are only ever set and never cleared.
                 If aFont.Strikeout Then Style("text-decoration") = "line-through"
+                aFont.Dispose()
             End Set
         End Property
 #End Region
@@ -79,6 +80,7 @@ Namespace CustomControlsWeb
             End Get
             Set(value As String)
                 _tooltip = value
+                MyBase.ToolTip = value
             End Set
         End Property
 

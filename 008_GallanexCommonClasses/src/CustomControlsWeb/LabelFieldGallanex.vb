@@ -29,7 +29,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Replace(Style("Width"), "px", "") & ", " & Replace(Style("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 ' Expects "width, height". For example, "120, 18" gives Width 120px and Height
@@ -66,7 +66,7 @@ Namespace CustomControlsWeb
                 ' culture.
                 newFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value)
                 Style("font-family") = newFont.Name
-                Style("font-size") = newFont.Size.ToString & "pt"
+                Style("font-size") = newFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
                 ' Style flags are only added and never cleared. When both underline and strikeout
                 ' are set, line-through wins.
                 If newFont.Bold = True Then
@@ -81,7 +81,7 @@ Namespace CustomControlsWeb
                 If newFont.Strikeout = True Then
                     Style("text-decoration") = "line-through"
                 End If
-
+                newFont.Dispose()
             End Set
         End Property
         <Browsable(True)> _
