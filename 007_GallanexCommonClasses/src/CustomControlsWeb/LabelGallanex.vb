@@ -26,8 +26,8 @@ Public Class LabelGallanex
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                ' Returns height first and then width, each with the "px" already stored.
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                ' Returns width and then height, in the same form the setter reads.
+                Return Replace(Me.Style("Width"), "px", "") & ", " & Replace(Me.Style("Height"), "px", "")
             End Get
             Set(ByVal value As String)
                 ' The text is read as "width, height". The part before the first comma becomes
@@ -76,9 +76,9 @@ Public Class LabelGallanex
                 Dim fontConverter As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 fnt = CType(fontConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
                 Me.Style("font-family") = fnt.Name
-                ' Single.ToString also follows the current culture, so the decimal separator in
-                ' this CSS value does too.
-                Me.Style("font-size") = fnt.Size.ToString() & "pt"
+                ' The size is written with the invariant culture, so this CSS value always uses a
+                ' dot as decimal separator.
+                Me.Style("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
                 ' These lines only add styles. A font without bold, italic or an effect leaves any
                 ' earlier value for that style in place.
                 If fnt.Bold Then Me.Style("font-weight") = "700"
@@ -87,6 +87,7 @@ Public Class LabelGallanex
                 ' This runs after the underline line, so a font with both effects ends up with
                 ' only line-through.
                 If fnt.Strikeout Then Me.Style("text-decoration") = "line-through"
+                fnt.Dispose()
             End Set
         End Property
 
@@ -108,9 +109,10 @@ Public Class LabelGallanex
                 Return _tooltip
             End Get
             Set(ByVal Value As String)
-                ' VB names ignore case, so this hides WebControl.ToolTip. The value stays in
-                ' _tooltip and the base ToolTip is not changed.
+                ' VB names ignore case, so this hides WebControl.ToolTip. The value is kept in
+                ' _tooltip and also passed to the base ToolTip so it is rendered.
                 _tooltip = Value
+                MyBase.ToolTip = Value
             End Set
         End Property
 
