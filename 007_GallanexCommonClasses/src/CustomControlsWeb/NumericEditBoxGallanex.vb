@@ -35,14 +35,14 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Style("Width") & ", " & Style("Height")
             End Get
 
             Set(value As String)
-                ' Value is "width, height": "120, 24" gives Width 120px and Height 24px. Without a
-                ' comma, Height is written and then the Width line throws.
-                Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Value is "width, height": "120, 24" or "120px, 24px" gives Width 120px and Height
+                ' 24px. Without a comma, Height is written and then the Width line throws.
+                Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -53,15 +53,16 @@ Namespace CustomControlsWeb
             End Get
 
             Set(value As String)
-                Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
+        Private _Font As String
         <Browsable(False)> _
         Public Property Font As String
             Get
-                Return Style("Font")
+                Return _Font
             End Get
             Set(value As String)
                 Dim aFont As Drawing.Font
@@ -69,14 +70,16 @@ Namespace CustomControlsWeb
                 ' Parsed with CurrentUICulture. "Arial, 9pt, style=Bold" gives font-family Arial,
                 ' font-size 9pt and font-weight 700.
                 aFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
+                _Font = value
                 Style("font-family") = aFont.Name
-                Style("font-size") = aFont.Size.ToString & "pt"
-                If aFont.Bold Then Style("font-weight") = "700"
-                If aFont.Italic Then Style("font-style") = "italic"
-                If aFont.Underline Then Style("text-decoration") = "underline"
-                ' Strikeout overwrites underline in text-decoration, and earlier style entries are
-                ' never cleared.
-                If aFont.Strikeout Then Style("text-decoration") = "line-through"
+                Style("font-size") = aFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                If aFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+                If aFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+                If aFont.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
+                ' Strikeout keeps an underline in text-decoration, and entries the font lacks are
+                ' removed.
+                If aFont.Strikeout Then Style("text-decoration") = If(aFont.Underline, "underline line-through", "line-through")
+                aFont.Dispose()
             End Set
         End Property
 #End Region
@@ -428,14 +431,14 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size As String
             Get
-                Return Style("Height") & ", " & Style("Width")
+                Return Style("Width") & ", " & Style("Height")
             End Get
 
             Set(value As String)
                 ' "width, height" order. Without a comma, Height is written before the Width line
                 ' throws.
-                Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -446,15 +449,16 @@ Namespace CustomControlsWeb
             End Get
 
             Set(value As String)
-                Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
+        Private _Font As String
         <Browsable(False)> _
         Public Property Font As String
             Get
-                Return Style("Font")
+                Return _Font
             End Get
             Set(value As String)
                 Dim aFont As Drawing.Font
@@ -462,13 +466,15 @@ Namespace CustomControlsWeb
                 ' Parsed with CurrentUICulture. "Arial, 9pt, style=Bold" gives Arial, 9pt and
                 ' weight 700.
                 aFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
+                _Font = value
                 Style("font-family") = aFont.Name
-                Style("font-size") = aFont.Size.ToString & "pt"
-                If aFont.Bold Then Style("font-weight") = "700"
-                If aFont.Italic Then Style("font-style") = "italic"
-                If aFont.Underline Then Style("text-decoration") = "underline"
-                ' Strikeout replaces underline, and earlier entries are never cleared.
-                If aFont.Strikeout Then Style("text-decoration") = "line-through"
+                Style("font-size") = aFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                If aFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+                If aFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+                If aFont.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
+                ' Strikeout keeps an underline, and entries the font lacks are removed.
+                If aFont.Strikeout Then Style("text-decoration") = If(aFont.Underline, "underline line-through", "line-through")
+                aFont.Dispose()
             End Set
         End Property
 #End Region
