@@ -32,7 +32,7 @@ Public Class PictureBoxGallanex
     Public Overloads Property Size() As String
         Get
 
-            Return Style.Item("Height") & ", " & Style.Item("Width")
+            Return Replace(Style.Item("Width"), "px", "") & ", " & Replace(Style.Item("Height"), "px", "")
         End Get
 
         Set(ByVal value As String)
@@ -76,7 +76,7 @@ Public Class PictureBoxGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Overloads Property Font() As String
         Get
-            Return Style.Item("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal value As String)
 
@@ -89,17 +89,16 @@ Public Class PictureBoxGallanex
             f = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
             Style.Item("font-family") = f.Name
-            Style.Item("font-size") = f.Size.ToString & "pt"
+            Style.Item("font-size") = f.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
 
-            ' Style entries are only ever added here. A later font without bold, italic or a line
-            ' style leaves the earlier CSS value in place.
-            If f.Bold Then Style.Item("font-weight") = "700"
+            ' A later font without bold, italic or a line style removes the earlier CSS value.
+            If f.Bold Then Style.Item("font-weight") = "700" Else Style.Remove("font-weight")
 
-            If f.Italic Then Style.Item("font-style") = "italic"
-            If f.Underline Then Style.Item("text-decoration") = "underline"
-            ' When a font is both underlined and struck out, this assignment overwrites the
-            ' underline, so only line-through is kept.
-            If f.Strikeout Then Style.Item("text-decoration") = "line-through"
+            If f.Italic Then Style.Item("font-style") = "italic" Else Style.Remove("font-style")
+            If f.Underline Then Style.Item("text-decoration") = "underline" Else Style.Remove("text-decoration")
+            ' When a font is both underlined and struck out, both line styles are kept.
+            If f.Strikeout Then Style.Item("text-decoration") = (Style.Item("text-decoration") & " line-through").Trim
+            ViewState("Font") = value
 
 
         End Set
@@ -425,7 +424,7 @@ Public Class PictureBoxGallanex
         If Not Me.Enabled Then
             e.Graphics.DrawImage(imgNotEnabled, e.ClipRectangle.Width - imgNotEnabled.Width, e.ClipRectangle.Height - imgNotEnabled.Height)
         End If
-        If Not Me.Enabled Then
+        If Not Me.isVisible Then
             e.Graphics.DrawImage(imgNotVisible, e.ClipRectangle.Width - imgNotVisible.Width, e.ClipRectangle.Height - imgNotVisible.Height)
         End If
     End Sub
@@ -466,7 +465,6 @@ Public Class PictureBoxGallanex
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PictureBoxGallanex))
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
         '
         'ImageList1
         '
@@ -477,7 +475,6 @@ Public Class PictureBoxGallanex
         Me.ImageList1.Images.SetKeyName(2, "Paste.bmp")
         Me.ImageList1.Images.SetKeyName(3, "Aquire.bmp")
         Me.ImageList1.Images.SetKeyName(4, "OpenParent.bmp")
-        CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
 
     End Sub
 
