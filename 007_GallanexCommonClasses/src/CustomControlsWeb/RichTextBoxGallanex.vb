@@ -16,14 +16,15 @@ Partial Public Class RichTextBoxGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Overloads Property Size() As String
         Get
-            Return Style.Item("Height") & ", " & Style.Item("Width")
+            Return Style.Item("Width") & ", " & Style.Item("Height")
         End Get
         Set(ByVal value As String)
-            ' Input is "width, height": "300, 150" gives Width 300px and Height 150px. Only the
-            ' height part is trimmed. A missing comma throws ArgumentOutOfRangeException after
-            ' Height is already written, and Nothing throws NullReferenceException.
-            Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-            Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+            ' Input is "width, height": "300, 150" or "300px, 150px" gives Width 300px and Height
+            ' 150px, so the getter's text can be written back. Only the height part is trimmed. A
+            ' missing comma throws ArgumentOutOfRangeException after Height is already written,
+            ' and Nothing throws NullReferenceException.
+            Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Style.Item("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
     ''' <summary>
@@ -38,10 +39,10 @@ Partial Public Class RichTextBoxGallanex
             Return Style.Item("Left") & ", " & Style.Item("Top")
         End Get
         Set(ByVal value As String)
-            ' Input is "left, top": "8, 64" gives Left 8px and Top 64px. A comma is required, as
-            ' in Size.
-            Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-            Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+            ' Input is "left, top": "8, 64" or "8px, 64px" gives Left 8px and Top 64px. A comma is
+            ' required, as in Size.
+            Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Style.Item("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
     ''' <summary>
@@ -53,7 +54,7 @@ Partial Public Class RichTextBoxGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Overloads Property Font() As String
         Get
-            Return Style.Item("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal value As String)
             Dim f As System.Drawing.Font
@@ -63,19 +64,20 @@ Partial Public Class RichTextBoxGallanex
             ' decides the list and decimal separators, so the same string may parse differently
             ' under another UI culture.
             f = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+            ViewState("Font") = value
 
             Style.Item("font-family") = f.Name
-            Style.Item("font-size") = f.Size.ToString & "pt"
+            Style.Item("font-size") = f.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
 
-            ' Style entries are only ever added here. A later font without bold, italic or a line
-            ' style leaves the earlier CSS value in place.
-            If f.Bold Then Style.Item("font-weight") = "700"
+            ' Entries the new font lacks are removed, so a later font without bold, italic or a
+            ' line style drops the earlier CSS value.
+            If f.Bold Then Style.Item("font-weight") = "700" Else Style.Remove("font-weight")
 
-            If f.Italic Then Style.Item("font-style") = "italic"
-            If f.Underline Then Style.Item("text-decoration") = "underline"
-            ' When a font is both underlined and struck out, this assignment overwrites the
-            ' underline, so only line-through remains.
-            If f.Strikeout Then Style.Item("text-decoration") = "line-through"
+            If f.Italic Then Style.Item("font-style") = "italic" Else Style.Remove("font-style")
+            If f.Underline Then Style.Item("text-decoration") = "underline" Else Style.Remove("text-decoration")
+            ' A font that is both underlined and struck out keeps both line styles.
+            If f.Strikeout Then Style.Item("text-decoration") = If(f.Underline, "underline line-through", "line-through")
+            f.Dispose()
         End Set
     End Property
 #Region "SelectFields"
@@ -214,6 +216,9 @@ Partial Public Class RichTextBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = value
 
             If value IsNot Nothing Then
@@ -399,7 +404,7 @@ Partial Public Class RichTextBoxGallanex
     <System.ComponentModel.Browsable(True)> _
     Public Property TextRTF() As String
         Get
-            Return TextRTF
+            Return Me.Rtf
         End Get
         Set(ByVal value As String)
             ' VB treats Nothing and "" as equal for strings, so both clear the text.
@@ -420,6 +425,7 @@ Partial Public Class RichTextBoxGallanex
                     Me.RichTextBox1.Text = value 'to small to be RTF
                     Exit Property
                 End If
+                Me.Rtf = value
 
             End If
 
