@@ -21,9 +21,8 @@ Public Class TabPageGallanex
         <System.ComponentModel.Browsable(False)> _
           Public Property Name() As String
             Get
-                ' Reads return TabPageClientId while writes go to the caption, so get and set
-                ' address different values.
-                Return Me.TabPageClientId
+                ' Reads return the caption, which is the value that writes set.
+                Return Me.Caption
 
             End Get
             Set(ByVal Value As String)
@@ -36,9 +35,9 @@ Public Class TabPageGallanex
         <System.ComponentModel.Browsable(True)> _
      Public Property Text() As String
             Get
-                ' As with Name, the getter returns TabPageClientId and the setter writes the
+                ' As with Name, the getter returns the caption and the setter writes the
                 ' caption.
-                Return Me.TabPageClientId
+                Return Me.Caption
 
             End Get
             Set(ByVal Value As String)
