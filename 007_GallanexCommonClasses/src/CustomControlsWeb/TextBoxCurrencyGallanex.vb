@@ -24,6 +24,7 @@ Namespace CustomControlsWeb
         Private _ACTBindable As Boolean = True
         Private _ACTisRemovable As Boolean = True
         Private _ACTSecurity As String = String.Empty
+        Private _Font As String
 
         ' other needs
         Private imgNotEnabled As System.Drawing.Bitmap = Nothing
@@ -32,14 +33,14 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Property Size() As String
             Get
-                Return [Style].Item("Height") & ", " & [Style].Item("Width")
+                Return [Style].Item("Width") & ", " & [Style].Item("Height")
             End Get
             Set(ByVal MyValue As String)
-                [Style].Item("Height") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim & "px"
-                ' Input is "Width, Height". Example: "120, 24" gives Width "120px" and Height
-                ' "24px". A value with no comma throws on this line, after Height has already been
-                ' set to the whole string plus "px".
-                [Style].Item("Width") = MyValue.Substring(0, MyValue.IndexOf(",")) & "px"
+                [Style].Item("Height") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                ' Input is "Width, Height". Example: "120, 24" or "120px, 24px" gives Width "120px"
+                ' and Height "24px". A value with no comma throws on this line, after Height has
+                ' already been set to the whole string plus "px".
+                [Style].Item("Width") = MyValue.Substring(0, MyValue.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -49,18 +50,18 @@ Namespace CustomControlsWeb
                 Return [Style].Item("Left") & ", " & [Style].Item("Top")
             End Get
             Set(ByVal MyValue As String)
-                [Style].Item("Top") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim & "px"
-                ' Input is "Left, Top". Example: "10, 35" gives Left "10px" and Top "35px". A
-                ' value with no comma throws on this line, after Top has already been set to the
-                ' whole string plus "px".
-                [Style].Item("Left") = MyValue.Substring(0, MyValue.IndexOf(",")) & "px"
+                [Style].Item("Top") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                ' Input is "Left, Top". Example: "10, 35" or "10px, 35px" gives Left "10px" and Top
+                ' "35px". A value with no comma throws on this line, after Top has already been set
+                ' to the whole string plus "px".
+                [Style].Item("Left") = MyValue.Substring(0, MyValue.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
         <System.ComponentModel.Browsable(False)> _
         Public Property Font() As String
             Get
-                Return [Style].Item("Font")
+                Return _Font
             End Get
             Set(ByVal MyValue As String)
                 Dim myFont As System.Drawing.Font
@@ -74,18 +75,18 @@ Namespace CustomControlsWeb
                     MyFontTypeConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, MyValue),  _
                     System.Drawing.Font _
                     )
+                _Font = MyValue
                 [Style].Item("font-family") = myFont.Name
-                ' Example: a 9.75 point font gives font-size "9.75pt" in a culture whose decimal
-                ' mark is a point.
-                [Style].Item("font-size") = myFont.Size.ToString & "pt"
+                ' Example: a 9.75 point font gives font-size "9.75pt" in every culture.
+                [Style].Item("font-size") = myFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
 
-                ' Style flags are only ever added, never cleared. Underline and strikeout both
-                ' write text-decoration, so with both set, line-through is kept because it is
-                ' written last.
-                If myFont.Bold Then [Style].Item("font-weight") = "700"
-                If myFont.Italic Then [Style].Item("font-style") = "italic"
-                If myFont.Underline Then [Style].Item("text-decoration") = "underline"
-                If myFont.Strikeout Then [Style].Item("text-decoration") = "line-through"
+                ' Style flags the font lacks are removed. Underline and strikeout both write
+                ' text-decoration, so with both set, both values are kept.
+                If myFont.Bold Then [Style].Item("font-weight") = "700" Else [Style].Remove("font-weight")
+                If myFont.Italic Then [Style].Item("font-style") = "italic" Else [Style].Remove("font-style")
+                If myFont.Underline Then [Style].Item("text-decoration") = "underline" Else [Style].Remove("text-decoration")
+                If myFont.Strikeout Then [Style].Item("text-decoration") = If(myFont.Underline, "underline line-through", "line-through")
+                myFont.Dispose()
 
             End Set
         End Property
