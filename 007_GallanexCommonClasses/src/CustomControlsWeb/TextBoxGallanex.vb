@@ -41,13 +41,14 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Property Size() As String
             Get
-                Return [Style].Item("Height") & ", " & [Style].Item("Width")
+                Return [Style].Item("Width") & ", " & [Style].Item("Height")
             End Get
             Set(ByVal MyValue As String)
-                [Style].Item("Height") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim & "px"
-                ' Input is "Width, Height". Example: "120, 24" gives Width "120px" and Height
-                ' "24px". Without a comma this line throws, after Height has already been set.
-                [Style].Item("Width") = MyValue.Substring(0, MyValue.IndexOf(",")) & "px"
+                [Style].Item("Height") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                ' Input is "Width, Height". Example: "120, 24" or "120px, 24px" gives Width "120px"
+                ' and Height "24px". Without a comma this line throws, after Height has already
+                ' been set.
+                [Style].Item("Width") = MyValue.Substring(0, MyValue.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -57,17 +58,17 @@ Namespace CustomControlsWeb
                 Return [Style].Item("Left") & ", " & [Style].Item("Top")
             End Get
             Set(ByVal MyValue As String)
-                [Style].Item("Top") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim & "px"
-                ' Input is "Left, Top". Example: "10, 35" gives Left "10px" and Top "35px".
-                ' Without a comma this line throws, after Top has already been set.
-                [Style].Item("Left") = MyValue.Substring(0, MyValue.IndexOf(",")) & "px"
+                [Style].Item("Top") = MyValue.Substring(MyValue.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                ' Input is "Left, Top". Example: "10, 35" or "10px, 35px" gives Left "10px" and Top
+                ' "35px". Without a comma this line throws, after Top has already been set.
+                [Style].Item("Left") = MyValue.Substring(0, MyValue.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
         <System.ComponentModel.Browsable(False)> _
         Public Property Font() As String
             Get
-                Return [Style].Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal MyValue As String)
                 Dim myFont As System.Drawing.Font
@@ -80,15 +81,17 @@ Namespace CustomControlsWeb
                     MyFontTypeConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, MyValue),  _
                     System.Drawing.Font _
                     )
+                ViewState("Font") = MyValue
                 [Style].Item("font-family") = myFont.Name
-                [Style].Item("font-size") = myFont.Size.ToString & "pt"
+                [Style].Item("font-size") = myFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
 
-                ' Flags are only added, never cleared. With both underline and strikeout set,
-                ' line-through wins because it is written last.
-                If myFont.Bold Then [Style].Item("font-weight") = "700"
-                If myFont.Italic Then [Style].Item("font-style") = "italic"
-                If myFont.Underline Then [Style].Item("text-decoration") = "underline"
-                If myFont.Strikeout Then [Style].Item("text-decoration") = "line-through"
+                ' Flags the font lacks are removed. With both underline and strikeout set, both
+                ' values are kept.
+                If myFont.Bold Then [Style].Item("font-weight") = "700" Else [Style].Remove("font-weight")
+                If myFont.Italic Then [Style].Item("font-style") = "italic" Else [Style].Remove("font-style")
+                If myFont.Underline Then [Style].Item("text-decoration") = "underline" Else [Style].Remove("text-decoration")
+                If myFont.Strikeout Then [Style].Item("text-decoration") = If(myFont.Underline, "underline line-through", "line-through")
+                myFont.Dispose()
 
             End Set
         End Property
