@@ -36,13 +36,13 @@ Namespace CustomControlsWeb
 #Region " Custom Properites "
   <Browsable(False)> Public Property Size() As String
     Get
-      Return Style("Height") & ", " & Style("Width")
+      Return Style("Width") & ", " & Style("Height")
     End Get
     Set(ByVal value As String)
-      ' Expects "width, height", with no unit. For example, "120, 20" gives Width 120px and Height
-      ' 20px. A value without a comma throws from Substring.
-      Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-      Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+      ' Expects "width, height", with or without px. For example, "120, 20" gives Width 120px and
+      ' Height 20px. A value without a comma throws from Substring.
+      Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+      Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
 
     End Set
   End Property
@@ -51,32 +51,32 @@ Namespace CustomControlsWeb
       Return Style("Left") & ", " & Style("Top")
     End Get
     Set(ByVal value As String)
-      ' Expects "left, top", with no unit. For example, "10, 30" gives Left 10px and Top 30px.
-      Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-      Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+      ' Expects "left, top", with or without px. For example, "10, 30" gives Left 10px and Top 30px.
+      Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+      Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
     End Set
   End Property
 
 
   <Browsable(False)> Public Property Font() As String
     Get
-      Return Style("Font")
+      Return CStr(ViewState("Font"))
     End Get
     Set(ByVal value As String)
       Dim converter As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
       ' Parsed with the current UI culture, so the decimal separator in the size follows that
       ' culture.
       Dim f1 As System.Drawing.Font = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+      ViewState("Font") = value
       Style("font-family") = f1.Name
-      Style("font-size") = f1.Size.ToString & "pt"
-      ' Styles are only ever added here, never cleared, so a font set earlier can leave bold or
-      ' italic behind.
-      If f1.Bold = True Then Style("font-weight") = "700"
-      If f1.Italic = True Then Style("font-style") = "italic"
-      If f1.Underline = True Then Style("text-decoration") = "underline"
-      ' Both styles use the same key, so when a font has underline and strikeout, line-through
-      ' wins.
-      If f1.Strikeout = True Then Style("text-decoration") = "line-through"
+      Style("font-size") = f1.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+      ' Styles the font lacks are removed, so a font set earlier leaves no bold or italic behind.
+      If f1.Bold = True Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+      If f1.Italic = True Then Style("font-style") = "italic" Else Style.Remove("font-style")
+      If f1.Underline = True Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
+      ' Both styles use the same key, so when a font has underline and strikeout, both are kept.
+      If f1.Strikeout = True Then Style("text-decoration") = If(f1.Underline, "underline line-through", "line-through")
+      f1.Dispose()
     End Set
   End Property
 
@@ -355,7 +355,7 @@ Public Property ACTGenerateOnNew() As Boolean
 
 #Region "Control Events"
 
-  Public Sub btn_Click(ByVal sender As Object, ByVal e As EventArgs)
+  Public Sub btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn.Click
     Try
       Dim args As New Gallanex.Common.Classes.CustomEventArgs
       ' ButtonClick is Shared, so every handler attached through any instance receives it.
@@ -626,9 +626,10 @@ Public Property isEnabled() As Boolean
   End Sub
   Private Sub RefreshUI(ByVal sender As Object)
     Try
-      ' Once the descriptor is resolved, later refreshes exit here. Attributes are set and
-      ' generation is attempted only on the first successful resolve.
+      ' Once the descriptor is resolved, later refreshes only attempt generation and exit here.
+      ' Attributes are set only on the first successful resolve.
       If Not Me.ACTFieldDescriptor Is Nothing Then
+        If Me.EntityBindingSource IsNot Nothing Then SetVisibleControls()
         Exit Sub
       ElseIf Me.EntityManager Is Nothing Then
         ' Thrown into the catch below, so it is logged rather than raised to the caller.

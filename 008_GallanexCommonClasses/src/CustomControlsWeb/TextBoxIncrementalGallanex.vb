@@ -41,15 +41,15 @@ Public Class TextBoxIncrementalGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Overloads Property Size() As String
         Get
-            ' The getter returns height first, which is the reverse of the order the setter reads.
-            Return Me.Style("Height") & ", " & Me.Style("Width")
+            ' The getter returns width first, the order the setter reads.
+            Return Me.Style("Width") & ", " & Me.Style("Height")
         End Get
         Set(ByVal Value As String)
-            ' Input is "width, height". "120, 20" gives Width 120px and Height 20px. Without a
-            ' comma, IndexOf is -1 and Substring(0, -1) throws ArgumentOutOfRangeException. Only
-            ' the height part is trimmed.
-            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            ' Input is "width, height". "120, 20" or "120px, 20px" gives Width 120px and Height
+            ' 20px. Without a comma, IndexOf is -1 and Substring(0, -1) throws
+            ' ArgumentOutOfRangeException. Only the height part is trimmed.
+            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
@@ -61,15 +61,15 @@ Public Class TextBoxIncrementalGallanex
         Set(ByVal Value As String)
             ' Input is "left, top". "10, 30" gives Left 10px and Top 30px. A missing comma throws
             ' the same way as Size.
-            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
     <System.ComponentModel.Browsable(False)> _
     Public Overloads Property Font() As String
         Get
-            Return Me.Style("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal value As String)
             '"Verdana, 10pt, bold, Italic, style=&quot;/&quot"
@@ -79,16 +79,16 @@ Public Class TextBoxIncrementalGallanex
             ' Parsing follows the current UI culture, so the list separator and decimal mark in
             ' the string must match it.
             newFont = DirectCast(typeConverter.ConvertFromString(Nothing, Globalization.CultureInfo.CurrentUICulture, value), Drawing.Font)
+            ViewState("Font") = value
             Me.Style("font-family") = newFont.Name
-            Me.Style("font-size") = newFont.Size.ToString & "pt"
-            ' Flags only ever add styles. A false flag leaves any earlier weight, style or
-            ' decoration in place.
-            If newFont.Bold = True Then Me.Style("font-weight") = "700"
-            If newFont.Italic = True Then Me.Style("font-style") = "italic"
-            If newFont.Underline = True Then Me.Style("text-decoration") = "underline"
-            ' If a font is both underlined and struck out, line-through wins because it is
-            ' assigned last.
-            If newFont.Strikeout = True Then Me.Style("text-decoration") = "line-through"
+            Me.Style("font-size") = newFont.Size.ToString(Globalization.CultureInfo.InvariantCulture) & "pt"
+            ' A false flag removes any earlier weight, style or decoration.
+            If newFont.Bold = True Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+            If newFont.Italic = True Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+            If newFont.Underline = True Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
+            ' If a font is both underlined and struck out, both are kept.
+            If newFont.Strikeout = True Then Me.Style("text-decoration") = If(newFont.Underline, "underline line-through", "line-through")
+            newFont.Dispose()
         End Set
     End Property
 
@@ -328,7 +328,7 @@ Public Class TextBoxIncrementalGallanex
             LogError.Write(ex, "GenerateIncrementalText")
         End Try
     End Sub
-    Sub btn_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Sub btn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn.Click
         Try
             Dim ee As New Gallanex.Common.Classes.CustomEventArgs
             RaiseEvent ButtonClick()
@@ -619,10 +619,12 @@ Public Class TextBoxIncrementalGallanex
     Private Sub RefreshUI(ByVal sender As Object)
         Try
 
-            ' Once the field descriptor is resolved this returns at once, so later record changes
-            ' that reach here through EntityChanged do not rerun SetVisibleControls or generate a
-            ' number.
-            If Not Me.ACTFieldDescriptor Is Nothing Then Exit Sub
+            ' Once the field descriptor is resolved, later record changes that reach here through
+            ' EntityChanged only rerun SetVisibleControls, which may generate a number.
+            If Not Me.ACTFieldDescriptor Is Nothing Then
+                If Me.EntityBindingSource IsNot Nothing Then SetVisibleControls()
+                Exit Sub
+            End If
             ' A missing manager is tolerated only when no field is set. Otherwise the exception
             ' thrown here is caught below and logged.
             If Me.EntityManager Is Nothing Then
