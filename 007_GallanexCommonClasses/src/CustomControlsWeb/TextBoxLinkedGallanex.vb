@@ -82,15 +82,16 @@ Public Class TextBoxLinkedGallanex
         <Browsable(False)> _
        Public Property [Size]() As String
             Get
-                ' Returns height first, then width, with units kept. For example, "44px, 200px".
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                ' Returns width first, then height, with units kept. For example, "200px, 44px".
+                Return Style.Item("Width") & ", " & Style.Item("Height")
             End Get
             Set(ByVal value As String)
-                ' Input is "width, height". For example, "200, 44" gives Width "200px" and Height
-                ' "44px". The text must contain a comma; without one, Substring(0, -1) throws
-                ' ArgumentOutOfRangeException. Only the part after the comma is trimmed.
-                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Input is "width, height", with or without px. For example, "200, 44" gives Width
+                ' "200px" and Height "44px". The text must contain a comma; without one,
+                ' Substring(0, -1) throws ArgumentOutOfRangeException. Only the part after the
+                ' comma is trimmed.
+                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -101,10 +102,10 @@ Public Class TextBoxLinkedGallanex
                 Return Style.Item("Left") & ", " & Style.Item("Top")
             End Get
             Set(ByVal value As String)
-                ' Input is "left, top". For example, "120, 30" gives Left "120px" and Top "30px".
-                ' A comma is required, as in Size.
-                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Input is "left, top", with or without px. For example, "120, 30" gives Left
+                ' "120px" and Top "30px". A comma is required, as in Size.
+                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -113,7 +114,7 @@ Public Class TextBoxLinkedGallanex
         <Browsable(False)> _
         Public Property [Font]() As String
             Get
-                Return Style.Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fnt As System.Drawing.Font
@@ -126,18 +127,19 @@ Public Class TextBoxLinkedGallanex
                 fnt = CType(font_converter.ConvertFromString(Nothing, _
                     Globalization.CultureInfo.CurrentUICulture, value), _
                     System.Drawing.Font)
+                ViewState("Font") = value
 
                 Style.Item("font-family") = fnt.Name
                 ' Font sizes are in points, so the CSS unit is pt, not px.
-                Style.Item("font-size") = fnt.Size.ToString & "pt"
-                ' Style entries are only added here. A font without bold does not remove a
-                ' font-weight written by an earlier assignment.
-                If fnt.Bold Then Style.Item("font-weight") = "700"
-                If fnt.Italic Then Style.Item("font-style") = "italic"
-                If fnt.Underline Then Style.Item("text-decoration") = "underline"
-                ' Underline and Strikeout share text-decoration. When both are set, line-through
-                ' wins because it is written last.
-                If fnt.Strikeout Then Style.Item("text-decoration") = "line-through"
+                Style.Item("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                ' A font without bold removes a font-weight written by an earlier assignment, and
+                ' so for italic and underline.
+                If fnt.Bold Then Style.Item("font-weight") = "700" Else Style.Remove("font-weight")
+                If fnt.Italic Then Style.Item("font-style") = "italic" Else Style.Remove("font-style")
+                If fnt.Underline Then Style.Item("text-decoration") = "underline" Else Style.Remove("text-decoration")
+                ' Underline and Strikeout share text-decoration. When both are set, both are kept.
+                If fnt.Strikeout Then Style.Item("text-decoration") = If(fnt.Underline, "underline line-through", "line-through")
+                fnt.Dispose()
 
             End Set
         End Property

@@ -13,14 +13,14 @@ Public Class TextBoxLinkedGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Property [Size]() As String
         Get
-            Return Me.Style("Height") & ", " & Me.Style("Width")
+            Return Me.Style("Width") & ", " & Me.Style("Height")
         End Get
         Set(ByVal Value As String)
-            ' Value is "width, height" in pixels without units. For example, "120, 20" gives Width
-            ' 120px and Height 20px. It must contain a comma; with none, the width Substring gets
-            ' a length of -1 and throws.
-            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            ' Value is "width, height" in pixels, with or without px. For example, "120, 20" gives
+            ' Width 120px and Height 20px. It must contain a comma; with none, the width Substring
+            ' gets a length of -1 and throws.
+            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
@@ -30,17 +30,17 @@ Public Class TextBoxLinkedGallanex
             Return Me.Style("Left") & ", " & Me.Style("Top")
         End Get
         Set(ByVal Value As String)
-            ' Value is "left, top" in pixels without units. For example, "10, 30" gives Left 10px
-            ' and Top 30px. A comma is required.
-            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            ' Value is "left, top" in pixels, with or without px. For example, "10, 30" gives Left
+            ' 10px and Top 30px. A comma is required.
+            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
     <System.ComponentModel.Browsable(False)> _
     Public Property [Font]() As String
         Get
-            Return Me.Style("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal Value As String)
             Dim _font As System.Drawing.Font
@@ -49,14 +49,15 @@ Public Class TextBoxLinkedGallanex
             ' UI culture. For example, "Arial, 10pt, style=Bold" gives font-family Arial,
             ' font-size 10pt and font-weight 700.
             _font = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
+            ViewState("Font") = value
             Me.Style("font-family") = _font.Name
-            Me.Style("font-size") = _font.Size.ToString & "pt"
-            If _font.Bold Then Me.Style("font-weight") = "700"
-            If _font.Italic Then Me.Style("font-style") = "italic"
-            ' Underline and strikeout share text-decoration; when both are set, line-through wins
-            ' because it is written last.
-            If _font.Underline Then Me.Style("text-decoration") = "underline"
-            If _font.Strikeout Then Me.Style("text-decoration") = "line-through"
+            Me.Style("font-size") = _font.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            If _font.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+            If _font.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+            ' Underline and strikeout share text-decoration; when both are set, both are kept.
+            If _font.Underline Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
+            If _font.Strikeout Then Me.Style("text-decoration") = If(_font.Underline, "underline line-through", "line-through")
+            _font.Dispose()
         End Set
     End Property
 
@@ -538,12 +539,12 @@ Public Class TextBoxMultiLineGallanex
     <System.ComponentModel.Browsable(False)> _
     Public Property [Size]() As String
         Get
-            Return Me.Style("Height") & ", " & Me.Style("Width")
+            Return Me.Style("Width") & ", " & Me.Style("Height")
         End Get
         Set(ByVal Value As String)
             ' Same "width, height" pixel format as TextBoxLinkedGallanex.Size; a comma is required.
-            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
@@ -554,29 +555,30 @@ Public Class TextBoxMultiLineGallanex
         End Get
         Set(ByVal Value As String)
             ' Same "left, top" pixel format as TextBoxLinkedGallanex.Location; a comma is required.
-            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+            Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+            Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
 
     <System.ComponentModel.Browsable(False)> _
     Public Property [Font]() As String
         Get
-            Return Me.Style("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal Value As String)
             Dim _font As System.Drawing.Font
             Dim converter As System.ComponentModel.TypeConverter = System.ComponentModel.TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
             ' Parses with the current UI culture, as in TextBoxLinkedGallanex.Font.
             _font = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
+            ViewState("Font") = value
             Me.Style("font-family") = _font.Name
-            Me.Style("font-size") = _font.Size.ToString & "pt"
-            If _font.Bold Then Me.Style("font-weight") = "700"
-            If _font.Italic Then Me.Style("font-style") = "italic"
-            ' When both underline and strikeout are set, line-through wins because it is written
-            ' last.
-            If _font.Underline Then Me.Style("text-decoration") = "underline"
-            If _font.Strikeout Then Me.Style("text-decoration") = "line-through"
+            Me.Style("font-size") = _font.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            If _font.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+            If _font.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+            ' When both underline and strikeout are set, both are kept.
+            If _font.Underline Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
+            If _font.Strikeout Then Me.Style("text-decoration") = If(_font.Underline, "underline line-through", "line-through")
+            _font.Dispose()
         End Set
     End Property
 
