@@ -80,15 +80,15 @@ Public Class TextBoxMultiLineGallanex
         <Browsable(False)> _
         Public Property [Size]() As String
             Get
-                ' Height comes first, then width, units included. For example, "44px, 200px".
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                ' Width comes first, then height, units included. For example, "200px, 44px".
+                Return Style.Item("Width") & ", " & Style.Item("Height")
             End Get
             Set(ByVal value As String)
-                ' Expects "width, height". For example, "300, 60" gives Width "300px" and Height
-                ' "60px". Without a comma, Substring(0, -1) throws ArgumentOutOfRangeException.
-                ' Only the part after the comma is trimmed.
-                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Expects "width, height", with or without px. For example, "300, 60" gives Width
+                ' "300px" and Height "60px". Without a comma, Substring(0, -1) throws
+                ' ArgumentOutOfRangeException. Only the part after the comma is trimmed.
+                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -99,10 +99,10 @@ Public Class TextBoxMultiLineGallanex
                 Return Style.Item("Left") & ", " & Style.Item("Top")
             End Get
             Set(ByVal value As String)
-                ' Expects "left, top". For example, "10, 80" gives Left "10px" and Top "80px". The
-                ' comma is required here too.
-                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                ' Expects "left, top", with or without px. For example, "10, 80" gives Left "10px"
+                ' and Top "80px". The comma is required here too.
+                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Style.Item("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -111,7 +111,7 @@ Public Class TextBoxMultiLineGallanex
         <Browsable(False)> _
         Public Property [Font]() As String
             Get
-                Return Style.Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fnt As System.Drawing.Font
@@ -124,18 +124,20 @@ Public Class TextBoxMultiLineGallanex
                 fnt = CType(font_converter.ConvertFromString(Nothing, _
                     Globalization.CultureInfo.CurrentUICulture, value), _
                     System.Drawing.Font)
+                ViewState("Font") = value
 
                 Style.Item("font-family") = fnt.Name
                 ' The font size is in points, so the CSS unit is pt.
-                Style.Item("font-size") = fnt.Size.ToString & "pt"
-                ' Entries are only added. A font without bold or italic leaves any earlier
-                ' font-weight or font-style in place.
-                If fnt.Bold Then Style.Item("font-weight") = "700"
-                If fnt.Italic Then Style.Item("font-style") = "italic"
-                If fnt.Underline Then Style.Item("text-decoration") = "underline"
+                Style.Item("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                ' A font without bold, italic or underline removes any earlier font-weight,
+                ' font-style or text-decoration.
+                If fnt.Bold Then Style.Item("font-weight") = "700" Else Style.Remove("font-weight")
+                If fnt.Italic Then Style.Item("font-style") = "italic" Else Style.Remove("font-style")
+                If fnt.Underline Then Style.Item("text-decoration") = "underline" Else Style.Remove("text-decoration")
                 ' This shares text-decoration with Underline and is written after it, so a font
-                ' with both renders as line-through.
-                If fnt.Strikeout Then Style.Item("text-decoration") = "line-through"
+                ' with both keeps both.
+                If fnt.Strikeout Then Style.Item("text-decoration") = If(fnt.Underline, "underline line-through", "line-through")
+                fnt.Dispose()
 
             End Set
         End Property
