@@ -12,20 +12,21 @@ Public Class TextBoxNumericGallanex
 
 #Region " Properties "
     Private _EntityName As String = String.Empty
+    Private _FontValue As String
    
     <Browsable(False)> _
     Public Overloads Property Size() As String
         Get
-            ' The getter returns "Height, Width", but the setter reads "Width, Height", so a value
-            ' read back cannot be written back unchanged.
-            Return Style("Height") & ", " & Style("Width")
+            ' The getter returns "Width, Height" in the order the setter reads, so a value read
+            ' back can be written back unchanged.
+            Return Style("Width") & ", " & Style("Height")
         End Get
         Set(ByVal value As String)
-            ' Text is "Width, Height": "120, 20" gives Width 120px and Height 20px. Without a
-            ' comma, Height gets the whole text and then the Width line throws
+            ' Text is "Width, Height": "120, 20" or "120px, 20px" gives Width 120px and Height
+            ' 20px. Without a comma, Height gets the whole text and then the Width line throws
             ' ArgumentOutOfRangeException.
-            Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
-            Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+            Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim().Replace("px", "") & "px"
+            Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
     <Browsable(False)> _
@@ -34,16 +35,16 @@ Public Class TextBoxNumericGallanex
             Return Style("Left") & ", " & Style("Top")
         End Get
         Set(ByVal value As String)
-            ' Text is "Left, Top": "10, 30" gives Left 10px and Top 30px. Without a comma, Top is
-            ' set before the Left line throws.
-            Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim() & "px"
-            Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+            ' Text is "Left, Top": "10, 30" or "10px, 30px" gives Left 10px and Top 30px. Without
+            ' a comma, Top is set before the Left line throws.
+            Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim().Replace("px", "") & "px"
+            Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
         End Set
     End Property
     <Browsable(False)> _
     Public Overloads Property Font() As String
         Get
-            Return Style("Font")
+            Return _FontValue
         End Get
         Set(ByVal value As String)
             Dim _font As System.Drawing.Font
@@ -53,17 +54,17 @@ Public Class TextBoxNumericGallanex
             converter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
             _font = DirectCast(converter.ConvertFromString(Nothing, _
             System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+            _FontValue = value
 
             Style("font-family") = _font.Name
-            Style("font-size") = _font.Size.ToString() & "pt"
-            ' Style entries are only ever added here, never cleared, so a later non-bold or
-            ' non-italic font does not undo an earlier one.
-            If _font.Bold Then Style("font-weight") = "700"
-            If _font.Italic Then Style("font-style") = "italic"
-            If _font.Underline Then Style("text-decoration") = "underline"
-            ' This runs after the underline check, so a font with both underline and strikeout
-            ' ends up as line-through only.
-            If _font.Strikeout Then Style("text-decoration") = "line-through"
+            Style("font-size") = _font.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+            ' Bold, italic and underline entries are removed when the font lacks them.
+            If _font.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+            If _font.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+            If _font.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
+            ' This runs after the underline check and keeps the underline when both are set.
+            If _font.Strikeout Then Style("text-decoration") = If(_font.Underline, "underline line-through", "line-through")
+            _font.Dispose()
         End Set
     End Property
 
