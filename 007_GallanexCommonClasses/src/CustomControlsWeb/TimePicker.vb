@@ -303,18 +303,18 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                ' Returns the stored style entries height first, each already carrying its unit,
-                ' for example "300px, 120px".
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                ' Returns the stored style entries width first, each already carrying its unit,
+                ' for example "120px, 300px".
+                Return Style.Item("Width") & ", " & Style.Item("Height")
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Style.Item("Height") = WithUnit(value.Substring(value.IndexOf(",") + 1))
                 ' Input is "width, height". For example "120, 300" gives Width 120px and Height
-                ' 300px, with px added to each part. Without a comma IndexOf returns -1, so Height
+                ' 300px, with px added to each part that has no unit. Without a comma IndexOf returns -1, so Height
                 ' is already set to the whole text plus px when this line throws
                 ' ArgumentOutOfRangeException.
-                Style.Item("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Width") = WithUnit(value.Substring(0, value.IndexOf(",")))
             End Set
         End Property
 
@@ -326,13 +326,19 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal value As String)
                 'eg 120px, 300px
-                Style.Item("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
+                Style.Item("Top") = WithUnit(value.Substring(value.IndexOf(",") + 1))
                 ' Input is "left, top". For example "120, 300" gives Left 120px and Top 300px.
                 ' Without a comma, Top is already set to the whole text plus px before this line
                 ' throws ArgumentOutOfRangeException.
-                Style.Item("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Style.Item("Left") = WithUnit(value.Substring(0, value.IndexOf(",")))
             End Set
         End Property
+
+        Private Shared Function WithUnit(ByVal part As String) As String
+            part = part.Trim
+            If IsNumeric(part) Then Return part & "px"
+            Return part
+        End Function
 
 #End Region
 
