@@ -145,10 +145,9 @@ Partial Public Class CustomSubEntity
                 ' is absent from lstGroups.
                 mCompanyList = HostFramework.Companies.GetCompanies(Nothing)
 
-                ' The reverse array gets upper bound Count - (linked - 1). For example, 10
-                ' companies and 3 linked IDs give upper bound 8, so there are 9 slots, and i
+                ' The reverse array gets upper bound Count, so every company has a slot, and i
                 ' counts only the slots actually written.
-                ReDim LookUpGuidArray(mCompanyList.Count - (lstGroups.Count - 1))
+                ReDim LookUpGuidArray(mCompanyList.Count)
                 i = 0
 
                 For Each lcompany In mCompanyList
@@ -278,9 +277,9 @@ Partial Public Class CustomSubEntity
                 ' All groups are loaded, and only those absent from lstGroups are kept.
                 mGroupList = HostFramework.Groups.GetGroups(Nothing)
 
-                ' The sizing follows the company version: 10 groups and 3 linked IDs give 9
-                ' slots, of which only i are written by the loop below.
-                ReDim LookUpGuidArray(mGroupList.Count - (lstGroups.Count - 1))
+                ' The sizing follows the company version: every group has a slot, and only i
+                ' are written by the loop below.
+                ReDim LookUpGuidArray(mGroupList.Count)
                 i = 0
 
                 For Each lGroup In mGroupList
@@ -406,9 +405,9 @@ Partial Public Class CustomSubEntity
                 ' are kept.
                 mOpportunityList = HostFramework.Opportunities.GetOpportunities(Nothing)
 
-                ' The sizing follows the company version: 10 opportunities and 3 linked IDs
-                ' give 9 slots, of which only i are written by the loop below.
-                ReDim LookUpGuidArray(mOpportunityList.Count - (lstOpportunities.Count - 1))
+                ' The sizing follows the company version: every opportunity has a slot, and
+                ' only i are written by the loop below.
+                ReDim LookUpGuidArray(mOpportunityList.Count)
                 i = 0
 
                 For Each lOpportunity In mOpportunityList
