@@ -51,13 +51,15 @@ Partial Public Class CustomSubEntity
             Dim cOpportunityz As OpportunityList = Nothing
             ' GetOpportunities is called by name because it is only invoked on hosts whose
             ' entry assembly version is above 12.0.0.0. On any other host cOpportunityz stays
-            ' Nothing when the loop below runs.
+            ' Nothing and the loop below is skipped.
             If Reflection.Assembly.GetEntryAssembly().GetName.Version > New Version(12, 0, 0, 0) Then
                 cOpportunityz = CallByName(cCustomSubEntityGallanex, "GetOpportunities", CallType.Method, New Object() {New SortCriteria() {New SortCriteria(HostFramework.Groups.GetMutableEntityFieldDescriptor("TBL_OPPORTUNITY.NAME"), ComponentModel.ListSortDirection.Ascending)}})
             End If
-            For Each cOpportunityx As Opportunity In cOpportunityz
-                alOpportunityIds.Add(cOpportunityx.ID)
-            Next
+            If cOpportunityz IsNot Nothing Then
+                For Each cOpportunityx As Opportunity In cOpportunityz
+                    alOpportunityIds.Add(cOpportunityx.ID)
+                Next
+            End If
             Dim oOpportunityIds(alOpportunityIds.Count - 1) As Guid
             Dim ix As Integer = 0
             For Each oID In alOpportunityIds

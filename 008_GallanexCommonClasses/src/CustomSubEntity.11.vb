@@ -627,10 +627,6 @@ Partial Public Class CustomSubEntity
           End If
 
         Next
-        ' A trailing " ; " is added unless the input list held exactly one contact. Two contacts
-        ' give "Ann [Acme] ; Bob ; ". The count is taken from cContactList, not from the names
-        ' actually written.
-        If cContactList.Count <> 1 Then sNames = sNames + " ; "
         Return sNames
       End If
     Catch ex As Exception
@@ -674,9 +670,9 @@ Partial Public Class CustomSubEntity
 
           Dim sdContactType As ContactFieldDescriptor = Contacts.GetContactFieldDescriptorByColumnName(HostFramework, "ISUSER")
           Dim sd As New System.ComponentModel.ListSortDirection
-          ' Only the exact text "Contacts First Then Users" sorts ISUSER ascending. Every other
+          ' Only "Contacts First Then Users", in any case, sorts ISUSER ascending. Every other
           ' type reaching this branch sorts it descending.
-          If sContactsDisplayType = "Contacts First Then Users" Then
+          If sContactsDisplayType.ToString.ToUpper = "Contacts First Then Users".ToString.ToUpper Then
             sd = ListSortDirection.Ascending
           Else
             sd = ListSortDirection.Descending
