@@ -443,12 +443,6 @@ Partial Public Class CustomSubEntity
                         End If
                     End If
                 Next
-                ' Whenever the list count is not exactly one, a trailing " ; " is appended, even
-                ' for an empty list. Two contacts give "FullName [Company] ; FullName ; ".
-                If cContactList.Count <> 1 Then
-                    cResultContact &= " ; "
-
-                End If
 
 
                 Return cResultContact
@@ -509,7 +503,7 @@ Partial Public Class CustomSubEntity
                     ' first.
                     Dim sort As ListSortDirection = ComponentModel.ListSortDirection.Ascending
 
-                    If sContactsDisplayType = "Contacts First Then Users" Then
+                    If sContactsDisplayType.ToString.ToUpper = "Contacts First Then Users".ToString.ToUpper Then
                         sort = ComponentModel.ListSortDirection.Ascending
                     Else
                         sort = ComponentModel.ListSortDirection.Descending
