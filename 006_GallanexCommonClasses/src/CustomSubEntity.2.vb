@@ -222,7 +222,7 @@ Partial Public Class CustomSubEntity
 
                 Case "System.Byte"
                     RtnString = cCurrentEntityDataRow(FieldName).ToString
-                Case "System.GUID"
+                Case "System.Guid"
                     RtnString = cCurrentEntityDataRow(FieldName).ToString
                 Case "System.Object"
                     RtnString = cCurrentEntityDataRow(FieldName).ToString

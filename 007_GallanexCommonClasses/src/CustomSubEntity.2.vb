@@ -114,10 +114,10 @@ Partial Public Class CustomSubEntity
                         'Case after a System.String field was changed to a Date field and not all records could be changed "0"
                     End Try
                 Case "System.DateTime"
-                    ' This conversion sits outside the inner Try, so a DBNull date surfaces as
-                    ' ACTFieldNotFound instead of empty text.
-                    dtTempValue = cCurrentEntityDataRow(FieldName)
+                    ' This conversion sits inside the inner Try, so a DBNull date gives empty
+                    ' text.
                     Try
+                        dtTempValue = cCurrentEntityDataRow(FieldName)
                         ' Date.MinValue is treated as "no date" and gives empty text, so the
                         ' default is used.
                         If dtTempValue = Date.MinValue Then
@@ -143,7 +143,7 @@ Partial Public Class CustomSubEntity
                     End Try
                 Case "System.Byte"
                     sReturnValue = cCurrentEntityDataRow(FieldName).ToString
-                Case "System.GUID"
+                Case "System.Guid"
                     sReturnValue = cCurrentEntityDataRow(FieldName).ToString
                 Case "System.Object" 'table without key or detail claims
                     sReturnValue = cCurrentEntityDataRow(FieldName).ToString

@@ -172,10 +172,10 @@ Partial Public Class CustomSubEntity
                 End Try
 
             ElseIf sDataType = "System.DateTime" Then
-                ' A DBNull date makes this cast throw outside the inner Try, so a null date
-                ' surfaces as ACTFieldNotFound rather than as the empty value.
-                dVal = CType(cCurrentEntityDataRow(FieldName), DateTime)
+                ' A DBNull date makes the cast throw inside the inner Try, so a null date gives
+                ' the empty value.
                 Try
+                    dVal = CType(cCurrentEntityDataRow(FieldName), DateTime)
                     ' Comparing a DateTime to Nothing tests for DateTime.MinValue, so only that
                     ' value is treated as empty.
                     If dVal = Nothing Then r_sVal = "" Else r_sVal = dVal.ToLongDateString
@@ -191,7 +191,7 @@ Partial Public Class CustomSubEntity
                 End Try
             ElseIf sDataType = "System.Byte" Then
                 r_sVal = cCurrentEntityDataRow(FieldName).ToString
-            ElseIf sDataType = "System.GUID" Then
+            ElseIf sDataType = "System.Guid" Then
                 r_sVal = cCurrentEntityDataRow(FieldName).ToString
             ElseIf sDataType = "System.Object" Then
                 r_sVal = cCurrentEntityDataRow(FieldName).ToString
