@@ -57,9 +57,9 @@ Partial Public Class CustomSubEntity
 
 				oProgressBar.Text = "Impact Suite"
 				oProgressBar.lblTitle.Text = "Creating table: " & sDisplayName
-				' Eight fixed steps plus one per specification row. For example, 5 rows give a
-				' Maximum of 13.
-				Dim iSteps As Integer = 8
+				' The starting value of 1 and nine fixed steps plus one per specification row. For
+				' example, 5 rows give a Maximum of 15.
+				Dim iSteps As Integer = 10
 				'***************************************************
 				'	READ FIRST STEP SPECIFICATION INFO
 				'***************************************************

@@ -44,10 +44,10 @@ Partial Public Class CustomSubEntity
 
                 progress.Text = "Impact Suite"
                 progress.lblTitle.Text = "Creating: " & sDisplayName
-                ' Eight covers the fixed steps, and each table row adds one. For example, a table
-                ' of 5 rows gives a maximum of 13. Skipped rows take no step, and PerformStep
-                ' never moves Value past Maximum.
-                Dim MaxNum As Integer = 8
+                ' Ten covers the starting value of 1 and the nine fixed steps, and each table row
+                ' adds one. For example, a table of 5 rows gives a maximum of 15. Skipped rows take
+                ' no step, and PerformStep never moves Value past Maximum.
+                Dim MaxNum As Integer = 10
                 If Not dt Is Nothing Then
                     MaxNum = MaxNum + dt.Rows.Count
                 End If

@@ -45,9 +45,10 @@ Partial Public Class CustomSubEntity
                 formSubEntityProgress.Text = "Impact Suite"
                 formSubEntityProgress.lblTitle.Text = "Creating table: " & sDisplayName
 
-                ' Maximum is 3 plus one per definition row, so 5 rows give 8. PerformStep never
+                ' Maximum is 9 (the starting value of 1 plus the eight steps before the rows) plus
+                ' one per definition row, so 5 rows give 14. PerformStep never
                 ' moves Value past Maximum.
-                Dim iStepsToPerform As Integer = 3
+                Dim iStepsToPerform As Integer = 9
                 If Not dt Is Nothing Then iStepsToPerform += dt.Rows.Count
                 formSubEntityProgress.ProgressBar1.Maximum = iStepsToPerform ''Setup progress bar
                 formSubEntityProgress.ProgressBar1.Value = 1

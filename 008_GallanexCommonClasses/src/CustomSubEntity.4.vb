@@ -36,9 +36,9 @@ Partial Public Class CustomSubEntity
                 frm.Text = "Impact Suite"
                 frm.lblTitle.Text = "Creating table: " & sDisplayName
                 Dim iCount As Integer
-                ' There are three fixed steps plus one per data row; with a 4-row table the
-                ' maximum is 7. The bar starts at 1.
-                iCount = 3
+                ' The bar starts at 1 and there are eight fixed steps plus one per data row; with
+                ' a 4-row table the maximum is 13.
+                iCount = 9
                 If dt IsNot Nothing Then
                     iCount = iCount + dt.Rows.Count
                 End If
