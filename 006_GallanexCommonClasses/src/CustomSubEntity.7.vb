@@ -381,6 +381,10 @@ Partial Public Class CustomSubEntity
 
                     Next
 
+                    ' The copy is saved before its children, so a failing save leaves no child
+                    ' pointing at a parent that was never stored.
+                    DuplicateItem.Update()
+
                     ' copy custom fields from child custom entities
 
                     Dim customsubents() As CustomEntityDescriptor = HostFramework.CustomEntities.GetCustomSubEntities()
@@ -461,8 +465,8 @@ Partial Public Class CustomSubEntity
                                     Dim ParentEntityNameCustomEntityFieldDescriptorNew As CustomEntityFieldDescriptor = GetFieldDescriptorByAlias("ParentEntityName", childEntityManager)
                                     ParentEntityNameCustomEntityFieldDescriptorNew.SetValue(childsubEntityDuplicatedItem, entitymanager.ManagedEntity.Name)
 
-                                    ' Each child copy is saved here, before the parent copy's
-                                    ' Update below.
+                                    ' Each child copy is saved here, after the parent copy was
+                                    ' saved above.
                                     childsubEntityDuplicatedItem.Update()
 
                                 Next

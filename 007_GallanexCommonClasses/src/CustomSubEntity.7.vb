@@ -96,8 +96,8 @@ Partial Public Class CustomSubEntity
 
             'Check to see if any of the defaults are not available 
             For Each cCustomEntityFieldDescriptor As Act.Framework.CustomEntities.CustomEntityFieldDescriptor In entitymanager.GetCustomEntityFieldDescriptors()
-                ' Any failure on one field is swallowed, so the remaining fields are still
-                ' processed and that field is left as it was.
+                ' Any failure on one field is logged, so the remaining fields are still
+                ' processed; a default token left in that field is cleared.
                 Try
                     Dim sFieldItem As String = cCustomEntityFieldDescriptor.GetValue(SubEntityItem)
                     If Not sFieldItem Is Nothing Then
@@ -156,9 +156,9 @@ Partial Public Class CustomSubEntity
                                 If System.Reflection.Assembly.GetEntryAssembly.GetName.Version > New System.Version(12, 0, 0, 0) Then
                                     Dim args2 As Object() = New Object(0) {}
                                     args2(0) = Nothing
-                                    ' Late-bound call, resolved at run time by name, with a single
-                                    ' Nothing argument.
-                                    Dim cFoundOpportunities As Act.Framework.Opportunities.OpportunityList = CallByName(HostFramework.Opportunities, "GetOpportunities", CallType.Method, args2)
+                                    ' Only the first opportunity linked to this item supplies the
+                                    ' value.
+                                    Dim cFoundOpportunities As Act.Framework.Opportunities.OpportunityList = SubEntityItem.GetOpportunities()
                                     ' An empty result makes Item(0) throw, which sets the field to
                                     ' an empty string.
                                     Try
@@ -171,7 +171,14 @@ Partial Public Class CustomSubEntity
                         End If
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "SubEntityItemAddDefaultValues")
+                    Try
+                        Dim oTokenValue As Object = cCustomEntityFieldDescriptor.GetValue(SubEntityItem)
+                        If Not oTokenValue Is Nothing AndAlso oTokenValue.ToString.StartsWith("<TBL_") Then
+                            cCustomEntityFieldDescriptor.SetValue(SubEntityItem, String.Empty)
+                        End If
+                    Catch
+                    End Try
                 End Try
             Next
 

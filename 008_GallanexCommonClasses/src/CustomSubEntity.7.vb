@@ -459,6 +459,10 @@ Partial Public Class CustomSubEntity
                     End If
                 Next
 
+                ' The duplicate is saved before its children, so a failing save leaves no child
+                ' pointing at a parent that was never stored.
+                newItem.Update()
+
                 'NOW DO OTHER CUSTOM SUB ENTITIES IF SELECTED IN PREFERENCES
                 For Each SubEntityDescriptor As Act.Framework.CustomEntities.CustomEntityDescriptor In HostFramework.CustomEntities.GetCustomSubEntities()
 
