@@ -144,6 +144,9 @@ Partial Public Class CustomSubEntity
                         End If
                     Next
 
+                    'save the entity before its children, so a failing save leaves no orphaned child
+                    mCustomSubEntityItem.Update()
+
                     ' Child tables are chosen by name through "Duplicate Table <name>".
                     For Each cet As Act.Framework.CustomEntities.CustomEntityDescriptor In HostFramework.CustomEntities.GetCustomSubEntities
                         'is this entitiy be duplicated

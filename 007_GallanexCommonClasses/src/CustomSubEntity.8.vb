@@ -127,6 +127,10 @@ Partial Public Class CustomSubEntity
                 Next
 
 
+                ' The new item is saved before any child copy, so a failing save leaves no child
+                ' pointing at a parent that was never stored.
+                NewItem.Update()
+
                 ' Every sub-entity type is scanned. A child table is copied only when its
                 ' "Duplicate Table <name>" preference is exactly "TRUE".
                 Dim subentities As CustomSubEntityDescriptor() = HostFramework.CustomEntities.GetCustomSubEntities()
@@ -208,7 +212,7 @@ Partial Public Class CustomSubEntity
                                 ' of the parent record.
                                 ParentEntityNameCustomDescriptor.SetValue(NewSubEntityGallanex, entitymanager.ManagedEntity.Name)
 
-                                ' Each child copy is saved on its own. This happens before the
+                                ' Each child copy is saved on its own. This happens after the
                                 ' new parent is saved.
                                 NewSubEntityGallanex.Update()
                             Next
