@@ -159,7 +159,7 @@ Partial Public Class CustomSubEntity
                 Dim ContactList As ContactList
                 ' The inverse is taken against every contact the framework returns here.
                 ContactList = HostFramework.Contacts.GetContacts
-                Dim pmGuids(ContactList.Count - (listOfContactIDs.Count - 1)) As Guid
+                Dim pmGuids(ContactList.Count - 1) As Guid
                 Dim i As Integer = 0
                 For Each contact As Contact In ContactList
                     Dim isInList As Boolean = False
@@ -182,6 +182,7 @@ Partial Public Class CustomSubEntity
                         End Try
                     End If
                 Next
+                ReDim Preserve pmGuids(i - 1)
                 pms = HostFramework.Contacts.GetContactsByID(Nothing, pmGuids)
             End If
             ' Showing the list only happens when SetCurrent is set and a host application is
@@ -271,7 +272,7 @@ Partial Public Class CustomSubEntity
                 ContactList = HostFramework.Contacts.GetContacts
                 ' The reverse lookup here matches the first overload, except there is no per-slot
                 ' Try around the assignment.
-                Dim pmGuids(ContactList.Count - (listOfContactIDs.Count - 1)) As Guid
+                Dim pmGuids(ContactList.Count - 1) As Guid
                 Dim i As Integer = 0
                 For Each contact As Contact In ContactList
                     Dim isInList As Boolean = False
@@ -286,6 +287,7 @@ Partial Public Class CustomSubEntity
                         i += 1
                     End If
                 Next
+                ReDim Preserve pmGuids(i - 1)
                 pms = HostFramework.Contacts.GetContactsByID(Nothing, pmGuids)
             End If
             If SetCurrent Then
