@@ -1134,8 +1134,8 @@ Public Class CustomSubEntityRelations
 
     ''' <summary>
     ''' Reads one field, by any of its names, from the activity's extended record. Returns
-    ''' Nothing when the name does not resolve in the extended table. Exceptions are passed on
-    ''' to the caller.
+    ''' Nothing when the name does not resolve in the extended table or the activity has no
+    ''' extended record. Exceptions are passed on to the caller.
     ''' </summary>
     Public Shared Function getActivityExtendedValue(ByVal HostFramework As ActFramework, ByVal EntityDataMode As GallanexEnumorators.EntityDataMode, ByVal FieldAlias As String, _
                                             ByVal Activity As Activity, _
@@ -1144,7 +1144,7 @@ Public Class CustomSubEntityRelations
         Try
             Dim SubEntityActivityExtended As CustomSubEntityGallanex = getActivityExtenedEntity(HostFramework, EntityDataMode, Activity, cEntityManagerExtended, cEntityManagerRelation)
             Dim ItemField As MutableEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(FieldAlias, cEntityManagerExtended)
-            If Not ItemField Is Nothing Then
+            If Not ItemField Is Nothing AndAlso Not SubEntityActivityExtended Is Nothing Then
                 Return ItemField.GetValue(SubEntityActivityExtended)
             End If
         Catch ex As Exception

@@ -514,10 +514,10 @@ Partial Public Class CustomSubEntityRelations
 
             Dim cSubEntity As CustomSubEntityGallanex = getActivityExtenedEntity(HostFramework, EntityDataMode, Activity, cEntityManagerExtended, cEntityManagerRelation)
             Dim sf As Act.Framework.CustomEntities.CustomEntityFieldDescriptor
-            ' Returns Nothing when the field is not found. This getter never creates an
-            ' extended record; setActivityExtendedValue does.
+            ' Returns Nothing when the field is not found or the activity has no extended
+            ' record. This getter never creates an extended record; setActivityExtendedValue does.
             sf = GetFieldDescriptorByANYString(FieldAlias, cEntityManagerExtended)
-            If sf IsNot Nothing Then
+            If sf IsNot Nothing AndAlso cSubEntity IsNot Nothing Then
                 getActivityExtendedValue = CType(sf, Act.Framework.MutableEntities.MutableEntityFieldDescriptor).GetValue(cSubEntity)
             Else : Return Nothing
 

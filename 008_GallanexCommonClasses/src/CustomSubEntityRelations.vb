@@ -921,8 +921,9 @@ Partial Public Class CustomSubEntityRelations
         Try
             Dim SubEntityActivityExtended As CustomSubEntityGallanex = getActivityExtenedEntity(HostFramework, EntityDataMode, Activity, cEntityManagerExtended, cEntityManagerRelation)
             Dim fd As CustomEntityFieldDescriptor = GetFieldDescriptorByANYString(FieldAlias, cEntityManagerExtended)
-            ' An alias that does not resolve on the extended entity returns Nothing.
-            If fd IsNot Nothing Then Return [fd].GetValue(SubEntityActivityExtended)
+            ' An alias that does not resolve on the extended entity, or an activity with no
+            ' extended record, returns Nothing.
+            If fd IsNot Nothing AndAlso SubEntityActivityExtended IsNot Nothing Then Return [fd].GetValue(SubEntityActivityExtended)
         Catch ex As Exception
             Throw ex
         End Try
