@@ -103,6 +103,7 @@ Public Class DataSchema
                         AddRequiredFields(HostFramework, cEntityDescriptor)
                     Next
                     HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                     ' The schema is refreshed only after the unlock, once every table has its
                     ' fields.
                     HostFramework.Fields.RefreshSchema()
@@ -196,6 +197,7 @@ Public Class DataSchema
                     Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
                     AddRequiredFields(HostFramework, cEntityDescriptor)
                     HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                     HostFramework.Fields.RefreshSchema()
                 End If
             End If

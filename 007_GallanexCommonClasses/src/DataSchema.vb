@@ -137,9 +137,11 @@ Public Class DataSchema
                     ' One unlock follows the whole loop, which pairs with the lock that
                     ' AddRequiredFields takes for each table.
                     HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                     ' The schema is refreshed after the unlock so that the field descriptors
                     ' include the newly added fields.
                     HostFramework.Fields.RefreshSchema()
+                    Return True
                 Else
                     ' Users who cannot modify the database are told why. A subscriber (remote)
                     ' database must be updated on the master and then resynced. Otherwise an
@@ -154,6 +156,7 @@ Public Class DataSchema
                 LogError.Write(ex, "UpdateSchema:HostFramework")
             End Try
         End If
+        Return Not lNeedtoUpdateSchema
     End Function
     ''' <summary>
     ''' Adds the five link fields that RequiredFieldsExists looks for. The aliases here and there
@@ -240,6 +243,7 @@ Public Class DataSchema
                         DataSchema.AddRequiredFields(HostFramework, cEntityDescriptor)
                         ' This unlock pairs with the lock taken inside AddRequiredFields.
                         HostFramework.Database.UnlockDatabase()
+                        Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                         CommonPlugin.ACTFM.Fields.RefreshSchema()
                     End If
                 End If

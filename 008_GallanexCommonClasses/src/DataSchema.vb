@@ -164,9 +164,11 @@ Public Class DataSchema
                     ' The lock that AddRequiredFields takes for each table is released only here,
                     ' after every table has been handled.
                     HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                     ' RefreshSchema runs after the unlock, so the session reloads its field list
                     ' with the new fields included.
                     HostFramework.Fields.RefreshSchema()
+                    Return True
 
                 ElseIf HostFramework.ActDatabase.IsSubscriber Then
                     ' A subscriber is told to update the master and resync. No schema change is
@@ -176,6 +178,7 @@ Public Class DataSchema
                     MessageBox.Show("The toolkit needs to update the database schema. Please log on as 'Administrator' to perform the update.", "Toolkit", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
+            Return Not RequiredFieldsDoesNotExists
 
         Catch ex As Exception
             LogError.Write(ex, "AddRequiredFields:ACTAPP")
@@ -287,6 +290,7 @@ Public Class DataSchema
                     Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
                     AddRequiredFields(HostFramework, cEntityDescriptor)
                     HostFramework.Database.UnlockDatabase()
+                    Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
                     HostFramework.Fields.RefreshSchema()
                 End If
             End If
