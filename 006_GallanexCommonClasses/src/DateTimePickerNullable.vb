@@ -40,11 +40,16 @@ Public Class DateTimePickerNullable
     End Property
     Public Overrides Property Text() As String
         Get
-            ' The time part is appended here, but the setter below writes only the date part.
+            ' The time part is appended here, and the setter below splits it off after the date mask.
             Return MaskedTextBox1.Text & " " & cboTime.Text
         End Get
         Set(ByVal Value As String)
-            MaskedTextBox1.Text = Value
+            If Value IsNot Nothing AndAlso Value.Length > MaskedTextBox1.Mask.Length Then
+                MaskedTextBox1.Text = Value.Substring(0, MaskedTextBox1.Mask.Length)
+                cboTime.Text = Value.Substring(MaskedTextBox1.Mask.Length).Trim()
+            Else
+                MaskedTextBox1.Text = Value
+            End If
         End Set
     End Property
     <System.ComponentModel.Browsable(False)> Public Shadows Property Value() As Nullable(Of Date)

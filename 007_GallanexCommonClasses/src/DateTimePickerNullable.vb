@@ -195,11 +195,16 @@ Public Class DateTimePickerNullable
 
     Public Overrides Property Text() As String
         Get
-            ' The getter joins date and time, but the setter only writes the date part.
+            ' The getter joins date and time. The setter splits them at the end of the date mask.
             Return MaskedTextBox1.Text & " " & cboTime.Text
         End Get
         Set(ByVal Newtext As String)
-            MaskedTextBox1.Text = Newtext
+            If Newtext IsNot Nothing AndAlso Newtext.Length > MaskedTextBox1.Mask.Length Then
+                MaskedTextBox1.Text = Newtext.Substring(0, MaskedTextBox1.Mask.Length)
+                cboTime.Text = Newtext.Substring(MaskedTextBox1.Mask.Length).Trim()
+            Else
+                MaskedTextBox1.Text = Newtext
+            End If
         End Set
     End Property
 
@@ -354,7 +359,7 @@ Public Class DateTimePickerNullable
 
         ' In time-only mode the combo covers the whole control and sits on top of the date box and
         ' the button.
-        If CType(Me, Gallanex.Common.Classes.CustomControls.CalendarComboGallanex).ShowOnlyTime Then
+        If TypeOf Me Is Gallanex.Common.Classes.CustomControls.CalendarComboGallanex AndAlso CType(Me, Gallanex.Common.Classes.CustomControls.CalendarComboGallanex).ShowOnlyTime Then
             Me.cboTime.Visible = True
             Me.cboTime.Location = New Point(0, 0)
             Me.cboTime.Size = Me.Size
@@ -454,9 +459,9 @@ Public Class DateTimePickerNullable
 
             'Make sure the time contains AM or PM values.
 
-            If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then
+            If System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("tt") AndAlso cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then
                 ' If no AM or PM was typed, the current clock decides which one is appended.
-                If Now.TimeOfDay.Hours > 12 Then
+                If Now.TimeOfDay.Hours >= 12 Then
                     cboTime.Text = cboTime.Text & " PM"
                 Else : cboTime.Text = cboTime.Text & " AM"
                 End If

@@ -43,11 +43,16 @@ Public Class DateTimePickerNullable
     End Property
     Public Overrides Property Text() As String
         Set(ByVal value As String)
-            MaskedTextBox1.Text = value
+            If value IsNot Nothing AndAlso value.Length > MaskedTextBox1.Mask.Length Then
+                MaskedTextBox1.Text = value.Substring(0, MaskedTextBox1.Mask.Length)
+                cboTime.Text = value.Substring(MaskedTextBox1.Mask.Length).Trim()
+            Else
+                MaskedTextBox1.Text = value
+            End If
         End Set
         Get
             ' The date and time are joined with a space, so an empty time leaves a trailing space.
-            ' The setter writes only the date box.
+            ' The setter splits them again at the end of the date mask.
             Return MaskedTextBox1.Text + " " + cboTime.Text
         End Get
     End Property
@@ -213,9 +218,9 @@ Public Class DateTimePickerNullable
             btnCal.BringToFront()
             lblAge.Visible = False
             cboTime.Visible = False
-            ' The cast requires this instance to be a CalendarComboGallanex. On any other type it
-            ' throws, the error is logged, and the time list stays hidden because it was hidden
-            ' just above.
+            ' Only a CalendarComboGallanex has the time settings below. On any other type the time
+            ' list stays hidden because it was hidden just above.
+            If Not TypeOf Me Is Gallanex.Common.Classes.CustomControls.CalendarComboGallanex Then Exit Sub
             With CType(Me, Gallanex.Common.Classes.CustomControls.CalendarComboGallanex)
 
                 If .ShowOnlyTime Then
@@ -317,8 +322,8 @@ Public Class DateTimePickerNullable
                 cboTime.Text = cboTime.Text.ToUpper.Replace("P", " PM")
             End If
             ' If no designator was typed, the current hour decides whether AM or PM is appended.
-            If cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then
-                If Now.TimeOfDay.Hours > 12 Then
+            If System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("tt") AndAlso cboTime.Text.ToUpper.IndexOf("PM") = -1 And cboTime.Text.ToUpper.IndexOf("AM") = -1 Then
+                If Now.TimeOfDay.Hours >= 12 Then
                     cboTime.Text = cboTime.Text & " PM"
                 Else
                     cboTime.Text = cboTime.Text & " AM"
