@@ -31,7 +31,9 @@ Public Class EditorLinkedFields
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
-        Me.IsCanceled = False
+        ' Only OK clears this, so closing with the window's close box counts as Cancel, also
+        ' when the property grid shows the form through its own ShowDialog.
+        Me.IsCanceled = True
         Me.Control = Nothing
 
         Me.Control = cControl
@@ -241,7 +243,7 @@ Public Class EditorLinkedFields
     End Function
 
     Public Shadows Function ShowDialog() As DialogResult
-
+        Me.IsCanceled = True
         Return MyBase.ShowDialog()
     End Function
 
@@ -257,8 +259,8 @@ Public Class EditorLinkedFields
     End Sub
 
     Private Sub ButtonCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonCancel.Click
-        ' Closing with the window's close box also hides the form, but IsCanceled keeps its last
-        ' value.
+        ' Closing with the window's close box also hides the form, and IsCanceled keeps the true
+        ' value set by New and ShowDialog.
         Me.IsCanceled = True
         Me.Hide()
     End Sub
