@@ -2,9 +2,9 @@ Imports System.Windows.Forms
 Public Class EditorSelectFields
 #Region "Public variables"
 	''' <summary>
-	''' Shared field, so every form instance reads and sets one path.
+	''' Instance field, so each form instance reads and sets its own path.
 	''' </summary>
-	Private Shared _FileNameandPath As String = String.Empty
+	Private _FileNameandPath As String = String.Empty
 
 	Public Property FileNameandPath() As String
 		Get
