@@ -194,7 +194,7 @@ Public Class EditorSelectTableAndField
             dRow = odsViewNames.Tables("ViewNames").NewRow
             dRow("Visible") = True
             dRow("Icon") = Images.GetEmbeddedIcon("Act.UI.IOpportunityView.ico")
-            dRow("ViewName") = "Opportunties"
+            dRow("ViewName") = "Opportunities"
             dRow("ViewKey") = "Act.UI.IOpportunityView"
             dRow("ImageKey") = "ImageKey:bbItem.SmallImageKey"
             odsViewNames.Tables("ViewNames").Rows.Add(dRow)

@@ -41,7 +41,7 @@ Public Class EditorSelectTableAndField
 
     ''' <summary>
     ''' For the built-in rows this is the stored ViewName text ("Contacts", "Company", "Groups",
-    ''' "Opportunties"), so callers comparing against it depend on those exact spellings.
+    ''' "Opportunities"), so callers comparing against it depend on those exact spellings.
     ''' </summary>
     Public ReadOnly Property GetEntityName() As String
         Get
@@ -249,7 +249,7 @@ Public Class EditorSelectTableAndField
             oDataRow.Item("Visible") = True
             oDataRow.Item("Icon") = Images.GetEmbeddedIcon("Act.UI.IOpportunityView.ico")
             ' This spelling is what GetEntityName returns for this row.
-            oDataRow.Item("ViewName") = "Opportunties"
+            oDataRow.Item("ViewName") = "Opportunities"
             oDataRow.Item("ViewKey") = "Act.UI.IOpportunityView"
             oDataRow.Item("ImageKey") = "ImageKey:bbItem.SmallImageKey"
             Me.odsViewNames.Tables("ViewNames").Rows.Add(oDataRow)
