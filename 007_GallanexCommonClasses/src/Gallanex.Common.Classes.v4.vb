@@ -91,7 +91,9 @@ Partial Public Class Activities
             If Imppref.GetValue("MultipleEditFormsSwitch") = "TRUE" Then
                 FrmActEntityEdit.Show()
             Else
-                If FrmActEntityEdit.ShowDialog() = DialogResult.OK Then
+                Dim EditResult As DialogResult = FrmActEntityEdit.ShowDialog()
+                FrmActEntityEdit.Dispose()
+                If EditResult = DialogResult.OK Then
                     Return True
                 Else
                     Return False
