@@ -491,7 +491,7 @@ Public Class Histories
     ''' </summary>
     Public Shared Function GetHistoryFieldDescriptorByDisplayName(ByVal HostFramework As ActFramework, ByVal sDisplayName As String) As Framework.Histories.HistoryFieldDescriptor
         For Each oDesc As Framework.Histories.HistoryFieldDescriptor In HostFramework.Histories.GetFieldDescriptors
-            If sDisplayName.ToUpper = oDesc.DisplayName.ToUpper Then
+            If oDesc.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = oDesc.DisplayName.ToUpper Then
                 Return oDesc
             End If
         Next

@@ -175,7 +175,7 @@ Public Class Histories
         Dim NFD As HistoryFieldDescriptor
         For Each NFD In HostFramework.Histories.GetFieldDescriptors
             ' The match ignores case because both sides are upper-cased.
-            If sDisplayName.ToUpper = NFD.DisplayName.ToUpper Then Return NFD
+            If NFD.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = NFD.DisplayName.ToUpper Then Return NFD
         Next 
         Return Nothing
     End Function

@@ -420,7 +420,7 @@ Public Class Histories
         Dim dbField As Act.Framework.Histories.HistoryFieldDescriptor
 
         For Each dbField In HostFramework.Histories.GetFieldDescriptors
-            If sDisplayName.ToUpper = dbField.DisplayName.ToUpper Then
+            If dbField.DisplayName IsNot Nothing AndAlso sDisplayName.ToUpper = dbField.DisplayName.ToUpper Then
                 Return dbField
             End If
         Next
