@@ -353,8 +353,8 @@ Public Class Notes
         GridEx.RootTable.Columns("NOTE NOTE").Width = 400
         GridEx.RootTable.Columns("NOTE NOTE").MaxLines = 4
       End If
-      GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.String, "NOTE", "NOTE_DATE", "NOTE_DATE", "Date", lVisible)
-      GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.DateTime, "NOTE", "NOTE_TYPE", "NOTE_TYPE", "Type", lVisible)
+      GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.DateTime, "NOTE", "NOTE_DATE", "NOTE_DATE", "Date", lVisible)
+      GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.String, "NOTE", "NOTE_TYPE", "NOTE_TYPE", "Type", lVisible)
       GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.String, "NOTE", "NOTEID", "NOTEID", "ID", False)
       GridExFunctions.GridExColumnCreate(GridEx, CType(7, Act.Framework.Database.FieldDataType), "NOTE", "NOTETYPEID", "NOTETYPEID", "TypeID", False)
       GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Boolean, "NOTE", "PRIVATE", "PRIVATE", "Private", lVisible)
