@@ -169,6 +169,7 @@ Partial Public Class Opportunities
                            i += 1
                        End If
                    Next
+                   ReDim Preserve gContactID(i - 1)
                    cContactList = HostFramework.Contacts.GetContactsByID(Nothing, gContactID)
                End If
 
@@ -191,20 +192,21 @@ Partial Public Class Opportunities
 		Dim rc As DialogResult
 
 		Try
-			Dim formPicker As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Groups")
-			' The groups already linked to the opportunity are preselected in the picker.
-			formPicker.SelectedGroups = Gallanex.Common.Classes.Opportunities.GetOpportunityGroups(HostFramework, cOpportunity, False)
-			formPicker.SelectedEntityType = Gallanex.Common.Views.frmSelectGroupCompany.EntityType.Groups
+			Using formPicker As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Groups")
+				' The groups already linked to the opportunity are preselected in the picker.
+				formPicker.SelectedGroups = Gallanex.Common.Classes.Opportunities.GetOpportunityGroups(HostFramework, cOpportunity, False)
+				formPicker.SelectedEntityType = Gallanex.Common.Views.frmSelectGroupCompany.EntityType.Groups
 
-			rc = formPicker.ShowDialog()
+				rc = formPicker.ShowDialog()
 
-			' Cancel returns Nothing, so callers must tell it apart from an empty selection.
-			' OK returns the whole selection, including groups that were already linked.
-			If rc = DialogResult.OK Then
-				Return formPicker.SelectedGroups
-			Else
-				Return Nothing
-			End If
+				' Cancel returns Nothing, so callers must tell it apart from an empty selection.
+				' OK returns the whole selection, including groups that were already linked.
+				If rc = DialogResult.OK Then
+					Return formPicker.SelectedGroups
+				Else
+					Return Nothing
+				End If
+			End Using
 		Catch exp As System.Exception
 			Throw exp
 		End Try
@@ -215,17 +217,18 @@ Partial Public Class Opportunities
 		Dim rc As DialogResult
 
 		Try
-			Dim formPicker As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Companies")
-			formPicker.SelectedCompanies = Gallanex.Common.Classes.Opportunities.GetOpportunityCompanies(HostFramework, cOpportunity, False)
-			formPicker.SelectedEntityType = Gallanex.Common.Views.frmSelectGroupCompany.EntityType.Companies
+			Using formPicker As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, "Companies")
+				formPicker.SelectedCompanies = Gallanex.Common.Classes.Opportunities.GetOpportunityCompanies(HostFramework, cOpportunity, False)
+				formPicker.SelectedEntityType = Gallanex.Common.Views.frmSelectGroupCompany.EntityType.Companies
 
-			rc = formPicker.ShowDialog()
+				rc = formPicker.ShowDialog()
 
-			' Cancel returns Nothing. OK returns the whole selection, including companies that
-			' were already linked.
-			If rc = DialogResult.OK Then
-				Return formPicker.SelectedCompanies
-			End If
+				' Cancel returns Nothing. OK returns the whole selection, including companies that
+				' were already linked.
+				If rc = DialogResult.OK Then
+					Return formPicker.SelectedCompanies
+				End If
+			End Using
 
 			Return Nothing
 		Catch exp As System.Exception
@@ -247,17 +250,18 @@ Partial Public Class Opportunities
 			dsort(0) = New SortCriteria(cFieldLastname, System.ComponentModel.ListSortDirection.Ascending)
 			dsort(1) = New SortCriteria(cFieldFirstname, System.ComponentModel.ListSortDirection.Ascending)
 
-			Dim ContactPicker As New Act.UI.Contacts.ContactPickerDialog(CommonPlugin.ACTAPP, HostFramework.Contacts.GetContacts(dsort), cContactList)
-			' Activated is raised each time the dialog regains focus, not only when it first
-			' shows, so the handler adds its field descriptors on every activation.
-			AddHandler ContactPicker.Activated, AddressOf oformPicker_Activated
+			Using ContactPicker As New Act.UI.Contacts.ContactPickerDialog(CommonPlugin.ACTAPP, HostFramework.Contacts.GetContacts(dsort), cContactList)
+				' Activated is raised each time the dialog regains focus; the handler removes
+				' itself on its first run, so its field descriptors are added once.
+				AddHandler ContactPicker.Activated, AddressOf oformPicker_Activated
 
-			ContactPicker.SelectedContactRequired = True
-			If ContactPicker.ShowDialog() = DialogResult.OK Then
-				Return ContactPicker.SelectedContacts
-			Else
-				Return Nothing
-			End If
+				ContactPicker.SelectedContactRequired = True
+				If ContactPicker.ShowDialog() = DialogResult.OK Then
+					Return ContactPicker.SelectedContacts
+				Else
+					Return Nothing
+				End If
+			End Using
 		Catch exp As Exception
 			Throw exp
 		End Try
@@ -282,9 +286,12 @@ Partial Public Class Opportunities
                    ' not report it as added.
                    dtProducts.AcceptChanges()
                Else
-                   ' Numbering continues from the grid's total row count plus one, and each
+                   ' Numbering continues from the grid's record row count plus one, and each
                    ' matching product takes the next number.
-                   Dim rowPosition As Integer = mGrid.RowCount + 1
+                   Dim rowPosition As Integer = 1
+                   For ii As Integer = 0 To mGrid.RowCount - 1
+                       If mGrid.GetRow(ii).RowType = RowType.Record Then rowPosition += 1
+                   Next
                    For Each cProduct As Act.Framework.Opportunities.Product In HostFramework.Products.GetProducts(Nothing)
                        ' Guid.ToString gives lowercase hyphenated digits without braces, so an
                        ' uppercase or braced string never matches and nothing is added.
