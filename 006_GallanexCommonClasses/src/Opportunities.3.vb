@@ -132,6 +132,7 @@ Partial Public Class Opportunities
                         iCounter += 1
                     End If
                 Next
+                ReDim Preserve oNewOpportunityIDs(iCounter - 1)
 
                 oList = HostFramework.Contacts.GetContactsByID(Nothing, oNewOpportunityIDs)
             End If
@@ -241,9 +242,12 @@ Partial Public Class Opportunities
                 Dim oNewRowNum As System.Data.DataRow
                 Dim iRowNum As Integer
 
-                ' Numbering in this branch starts from the full grid row count, including
-                ' non-record rows. The other branch counts only Record rows.
-                iRowNum = mGrid.RowCount + 1
+                ' Numbering in this branch starts from the count of record rows, as in the
+                ' other branch.
+                iRowNum = 1
+                For iCounter = 0 To mGrid.RowCount - 1
+                    If mGrid.GetRow(iCounter).RowType = Janus.Windows.GridEX.RowType.Record Then iRowNum += 1
+                Next
                 ' Every product whose ID string matches ProductGuidString adds a row. The
                 ' comparison uses Guid.ToString's default lowercase hyphenated form, so the
                 ' argument must be in that form to match.

@@ -238,9 +238,9 @@ Partial Public Class Opportunities
                 ' this block is swallowed, and the cells written before it keep their values.
                 cRow.Item("OPPORTUNITY ActivitiesOpen") = iActivitiesOpen
                 cRow.Item("OPPORTUNITY ActivitiesClosed") = iActivitiesClosed
-                ' The ratio is stored only when both counts are nonzero, and any zero count
+                ' The ratio is stored only when the total count is nonzero, and a zero total
                 ' stores 0. For example, 3 open and 1 closed gives 1 / 4 = 0.25.
-                If iActivitiesOpen <> 0 And iActivitiesClosed <> 0 Then
+                If iActivitiesOpen + iActivitiesClosed <> 0 Then
                     cRow.Item("OPPORTUNITY ActivitiesClosedPercentage") = iActivitiesClosed / (iActivitiesOpen + iActivitiesClosed)
                 Else
                     cRow.Item("OPPORTUNITY ActivitiesClosedPercentage") = 0
@@ -264,7 +264,7 @@ Partial Public Class Opportunities
                 cRow.Item("OPPORTUNITY ActivitiesClosedDuration") = iDurationClosed
                 ' This uses the same rule as the count ratio, applied to the rounded minute
                 ' totals. For example, 30 open and 90 closed gives 0.75.
-                If iDurationOpen <> 0 And iDurationClosed <> 0 Then
+                If iDurationOpen + iDurationClosed <> 0 Then
                     cRow.Item("OPPORTUNITY ActivitiesClosedPercentageDuration") = iDurationClosed / (iDurationOpen + iDurationClosed)
                 Else
                     cRow.Item("OPPORTUNITY ActivitiesClosedPercentageDuration") = 0

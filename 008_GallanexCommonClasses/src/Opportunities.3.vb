@@ -227,6 +227,7 @@ Partial Public Class Opportunities
                         ctr = ctr + 1
                     End If
                 Next
+                ReDim Preserve laContactIDs(ctr - 1)
                 Contacts = HostFramework.Contacts.GetContactsByID(Nothing, laContactIDs)
             End If
 
@@ -356,7 +357,11 @@ Partial Public Class Opportunities
                 dtProducts.AcceptChanges()
             Else
                 'Called From GridEx Toolbar Add Button
-                Dim iRowNumber As Integer = mGrid.RowCount + 1
+                ' Numbering continues from the count of record rows, as for a blank line item.
+                Dim iRowNumber As Integer = 1
+                For iRow As Integer = 0 To mGrid.RowCount - 1
+                    If mGrid.GetRow(iRow).RowType = Janus.Windows.GridEX.RowType.Record Then iRowNumber += 1
+                Next
 
                 For Each p As Product In HostFramework.Products.GetProducts
                     ' The match is a string comparison against Guid.ToString(), so
