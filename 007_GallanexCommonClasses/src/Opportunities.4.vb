@@ -36,8 +36,9 @@ Partial Public Class Opportunities
             ByVal lPullGroups As Boolean)
 
         ' Defers change notification and validation until EndEdit at the end; an exception thrown
-        ' from a section skips EndEdit and leaves the row in edit mode.
+        ' from a section cancels the edit before it propagates.
         cRow.BeginEdit()
+        Try
 
         'MUTABLE:  ASSOCIATED_WITH
         If lPullContacts = True Then
@@ -456,6 +457,10 @@ Partial Public Class Opportunities
 
         ' Commits all edits made since BeginEdit in one step.
         cRow.EndEdit()
+        Catch
+            cRow.CancelEdit()
+            Throw
+        End Try
     End Sub
 
 #End Region

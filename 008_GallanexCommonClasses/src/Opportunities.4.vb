@@ -20,8 +20,10 @@ Partial Public Class Opportunities
     ''' fill even when they are hidden.
     ''' </summary>
     Public Shared Sub PopulateOpportunityRowGridExMutable(ByVal HostFramework As ActFramework, ByRef cRow As DataRow, ByRef cOpportunity As Act.Framework.Opportunities.Opportunity, ByVal m_Grid As Janus.Windows.GridEX.GridEX, ByVal sDataMembers As String, ByVal RTFBox As System.Windows.Forms.RichTextBox, ByVal lPullActivities As Boolean, ByVal lPullAssociatedGroups As Boolean, ByVal lPullAssociatedCompanies As Boolean, ByVal lPullProductInfo As Boolean, ByVal lPullContacts As Boolean, ByVal lPullCompanies As Boolean, ByVal lPullGroups As Boolean)
-        ' Every write below belongs to one edit, which EndEdit commits at the end of the method.
+        ' Every write below belongs to one edit, which EndEdit commits at the end of the method;
+        ' an exception thrown from a section cancels the edit before it propagates.
         cRow.BeginEdit()
+        Try
         If lPullContacts Then
             Try
                 Dim cCol As GridEXColumn
@@ -221,7 +223,7 @@ Partial Public Class Opportunities
 
                 cRow("OPPORTUNITY ActivitiesOpen") = iActivitiesOpen
                 cRow("OPPORTUNITY ActivitiesClosed") = iActivitiesClosed
-                If Not iActivitiesOpen = 0 And Not iActivitiesClosed = 0 Then
+                If iActivitiesOpen + iActivitiesClosed <> 0 Then
                     ' The result is a fraction, not a whole percentage: 3 closed and 1 open give
                     ' 0.75.
                     cRow("OPPORTUNITY ActivitiesClosedPercentage") = iActivitiesClosed / (iActivitiesOpen + iActivitiesClosed)
@@ -243,7 +245,7 @@ Partial Public Class Opportunities
                 'DURATIONS
                 cRow("OPPORTUNITY ActivitiesOpenDuration") = iActivitiesOpenDuration
                 cRow("OPPORTUNITY ActivitiesClosedDuration") = iActivitiesClosedDuration
-                If Not iActivitiesOpenDuration = 0 And Not iActivitiesClosedDuration = 0 Then
+                If iActivitiesOpenDuration + iActivitiesClosedDuration <> 0 Then
                     ' Minutes are weighted the same way: 30 closed minutes and 90 open minutes
                     ' give 0.25.
                     cRow("OPPORTUNITY ActivitiesClosedPercentageDuration") = iActivitiesClosedDuration / (iActivitiesOpenDuration + iActivitiesClosedDuration)
@@ -528,6 +530,10 @@ Partial Public Class Opportunities
             Throw New Exception("PopulateOpportunityRowGridEx: TotalQty.")
         End Try
         cRow.EndEdit()
+        Catch
+            cRow.CancelEdit()
+            Throw
+        End Try
     End Sub
 #End Region
 
