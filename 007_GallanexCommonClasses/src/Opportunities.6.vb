@@ -201,6 +201,7 @@ Partial Public Class Opportunities
 						Case "2" : ActivityCourse = "Open"
 						Case "3" : ActivityCourse = "Won"
 					End Select
+					If ActivityCourse <> String.Empty Then ReturnValue = ActivityCourse
 
 				Case "Total".ToUpper, "OPPORTUNITY.Total".ToUpper
 					ReturnValue = DirectCast(GetOpportunityFieldDescriptorByANYMutable(HostFramework, "Total").GetValue(CurrentOpportunity), Decimal).ToString("c")
