@@ -234,10 +234,10 @@ Partial Public Class Opportunities
 					If Not sFieldName.IndexOf(".") = -1 Then
 						sTableName = sFieldName.Substring(0, sFieldName.IndexOf("."))
 						sDataMember = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
-						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByAliasMutable(HostFramework, sFieldName)
-						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByDisplayNameMutable(HostFramework, sFieldName)
-						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByColumnNameMutable(HostFramework, sFieldName)
-						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByDataMemberMutable(HostFramework, sFieldName)
+						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByAliasMutable(HostFramework, sDataMember)
+						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByDisplayNameMutable(HostFramework, sDataMember)
+						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByColumnNameMutable(HostFramework, sDataMember)
+						If oFld Is Nothing Then oFld = GetOpportunityFieldDescriptorByDataMemberMutable(HostFramework, sDataMember)
 					End If
 				Catch ex As Exception
 				End Try
@@ -397,7 +397,7 @@ Partial Public Class Opportunities
                    Dim FldDescriptor As Object
                    For Each FldDescriptor In CType(HostFramework.Opportunities.GetFieldDescriptors(), DBFieldDescriptor())
                        'Check the Name Match
-                       If sDataMember.ToUpper = FldDescriptor.DatatMember.ToUpper Then
+                       If sDataMember.ToUpper = FldDescriptor.ColumnName.ToUpper Then
                            'It is a match so return the descriptor
                            Return CType(FldDescriptor, OpportunityFieldDescriptor)
                        End If

@@ -194,10 +194,10 @@ Partial Public Class Opportunities
                     Dim sTable As String = sFieldName.Substring(0, sFieldName.IndexOf("."))
                     Dim sField As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
 
-                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByAliasMutable(HostFramework, sFieldName)
-                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDisplayNameMutable(HostFramework, sFieldName)
-                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByColumnNameMutable(HostFramework, sFieldName)
-                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDataMemberMutable(HostFramework, sFieldName)
+                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByAliasMutable(HostFramework, sField)
+                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDisplayNameMutable(HostFramework, sField)
+                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByColumnNameMutable(HostFramework, sField)
+                    If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDataMemberMutable(HostFramework, sField)
                 End If
             Catch ex2 As Exception
 
@@ -330,7 +330,7 @@ Partial Public Class Opportunities
         Try
             If HostFramework IsNot Nothing Then
                 For Each cFD As Object In CType(HostFramework.Opportunities, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors
-                    If sDataMember.ToUpper = cFD.DatatMember.ToUpper Then Return cFD
+                    If sDataMember.ToUpper = cFD.ColumnName.ToUpper Then Return cFD
                 Next
             End If
             Return Nothing
