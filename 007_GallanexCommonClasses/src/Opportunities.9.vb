@@ -134,7 +134,7 @@ Partial Public Class Opportunities
                 arOut.Add(New ObjectMergeField("Subtotal", "Subtotal", "Subtotal", "OPP:Subtotal", Nothing, "OBJ:Opportunity"))
                 arOut.Add(New ObjectMergeField("Shipping", "Shipping", "Shipping", "OPP:Shipping", Nothing, "OBJ:Opportunity"))
                 arOut.Add(New ObjectMergeField("Total", "Total", "Total", "OPP:Total", Nothing, "OBJ:Opportunity"))
-                arOut.Add(New ObjectMergeField("WeightedTotal", "Weighted Total", "OPP:WeightedTotal", "WeightedTotal", Nothing, "OBJ:Opportunity"))
+                arOut.Add(New ObjectMergeField("WeightedTotal", "Weighted Total", "WeightedTotal", "OPP:WeightedTotal", Nothing, "OBJ:Opportunity"))
             End If
             ' The list can be empty on the schema branch when no descriptor has a display name and
             ' the product manager returns no line-item fields.
