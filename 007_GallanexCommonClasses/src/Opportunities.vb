@@ -8,9 +8,9 @@ Partial Public Class Opportunities
     ''' column layout without loading any rows.
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
+        Dim cConn As New OleDb.OleDbConnection
+        Dim cCommand As New OleDb.OleDbCommand
         Try
-            Dim cConn As New OleDb.OleDbConnection
-            Dim cCommand As New OleDb.OleDbCommand
 
             cConn.ConnectionString = CurrentConnectionString
             cConn.Open()
@@ -50,6 +50,11 @@ Partial Public Class Opportunities
 
         Catch ex As Exception
             Throw ex
+        Finally
+            ' Also on an error, the command and the connection (and with it the reader) are
+            ' released.
+            cCommand.Dispose()
+            cConn.Dispose()
         End Try
     End Function
     ''' <summary>
