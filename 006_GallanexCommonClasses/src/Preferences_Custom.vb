@@ -118,6 +118,7 @@ Public Class Preferences_Custom
     <DebuggerStepThrough()>
     Public Function SetValue(ByVal AttributeName As String, ByVal Value As String) As String
         Dim NeedSave As Boolean = False
+        Dim Saving As Boolean = False
         Try
 
             Dim tmpDR As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
@@ -136,6 +137,7 @@ Public Class Preferences_Custom
                 End If
             End If
             If NeedSave = True Then
+                Saving = True
                 Dim i As Integer = 0
                 ' Waits at most 51 polls of 100 ms, about 5.1 seconds, then writes anyway.
                 While Computer.FileInUse(ConfigFilename)
@@ -147,7 +149,10 @@ Public Class Preferences_Custom
             End If
             Return Value
         Catch ex As Exception
-            ' Retries once after a second. The caller gets Nothing even if that retry saves.
+            ' A failed save is retried once after a second; a failure before it, such as a missing
+            ' table, writes nothing. The caller gets Nothing even if that retry saves.
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
+            If Not Saving Then Return Nothing
             Threading.Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilename)

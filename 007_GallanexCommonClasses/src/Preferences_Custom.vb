@@ -56,7 +56,10 @@ Public Class Preferences_Custom
         Get
             ' This reads the field directly. The trailing backslash is present only after the
             ' PreferenceFolderShared getter has run, as it does in the constructor. When the
-            ' shared folder is empty, the name is relative to the current directory.
+            ' shared folder is empty, the preference folder is used instead.
+            If _PreferenceFolderShared = String.Empty AndAlso _PreferenceFolder <> String.Empty Then
+                Return PreferenceFolder & "Custom.ConfigV4.xml"
+            End If
             Return _PreferenceFolderShared & "Custom.ConfigV4.xml"
         End Get
     End Property
@@ -149,6 +152,7 @@ Public Class Preferences_Custom
         Dim oDataRow As DataRow
         Dim oNewDataRow As DataRow
         Dim iCounter As Integer
+        Dim bSaving As Boolean = False
 
         Try
             oDataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
@@ -163,6 +167,7 @@ Public Class Preferences_Custom
             End If
 
             ' Save
+            bSaving = True
             iCounter = 0
             ' This waits at most 51 × 100 ms, about 5 s, and then writes even if the file is still
             ' in use.
@@ -178,6 +183,8 @@ Public Class Preferences_Custom
         Catch ex As System.Exception
             ' After a failed save, the write is tried once more after 3 s. Nothing is returned in
             ' either case, even when the retry succeeds.
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
+            If Not bSaving Then Return Nothing
             Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilename)

@@ -74,8 +74,9 @@ Public Class Preferences_Custom
 
     Public ReadOnly Property ConfigFilename() As String
         Get
-            ' The file lives only in the shared folder. If no shared folder was given, this is
-            ' the bare name "ConfigV4.xml", resolved against the current directory.
+            ' The file lives in the shared folder. If no shared folder was given, it lives in
+            ' the preference folder.
+            If _PreferenceFolderShared = String.Empty Then Return PreferenceFolder + "ConfigV4.xml"
             Return _PreferenceFolderShared + "ConfigV4.xml"
         End Get
     End Property
