@@ -745,10 +745,15 @@ Public Class Preferences_GallanexSDK_Custom
 
         Catch ex As Exception
             ' After a failed write, waits one second and tries once more. The function returns
-            ' Nothing after any exception, whether or not the retry saved the file.
+            ' Nothing after any exception, whether or not the retry saved the file. With no config
+            ' table loaded nothing is written.
             System.Threading.Thread.Sleep(1000)
             Try
-                oDataSetConfig.WriteXml(AppConfigFilename)
+                If oDataSetConfig.Tables.Contains(ConfigTableName) Then
+                    oDataSetConfig.WriteXml(AppConfigFilename)
+                Else
+                    LogError.Write(ex, "PreferencesDataSet:SetValue")
+                End If
 
             Catch exx As Exception
                 LogError.Write(exx, "PreferencesDataSet:SetValue")

@@ -562,8 +562,12 @@ Public Class Preferences_GallanexSDK_Custom
                 ' Any exception above lands here after a five second pause, a failed Find
                 ' included. The row change is already in memory, so this rewrites the whole set
                 ' once more. Even when it succeeds the function returns Nothing; only a first-try
-                ' write returns Value.
-                oDataSetConfig.WriteXml(AppConfigFilename)
+                ' write returns Value. With no config table loaded nothing is written.
+                If oDataSetConfig.Tables.Contains(ConfigTableName) Then
+                    oDataSetConfig.WriteXml(AppConfigFilename)
+                Else
+                    Call LogError.Write(ex, "PreferencesDataSet:SetValue")
+                End If
             Catch ex2 As Exception
                 Call LogError.Write(ex2, "PreferencesDataSet:SetValue")
                 Return Nothing
