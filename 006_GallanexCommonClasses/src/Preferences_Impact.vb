@@ -414,6 +414,8 @@ Public Class Preferences_Impact
             PreferenceFolder = sPreferenceFolder
             Me.CurrentDatabaseName = CurrentDatabaseName
 
+            ' A failed folder move is logged and the config is still loaded.
+            Try
             If sPreferenceFolderShared <> String.Empty Then
                 ' For sPreferenceFolderShared "S:\Act" this becomes "S:\Act\Gallanex\Toolkit\".
                 ' With no shared folder given, PreferenceFolderShared stays empty, and the
@@ -455,6 +457,9 @@ Public Class Preferences_Impact
                     End If
                 End If
             End If
+            Catch ex As Exception
+                Utilities.LogError.Write(ex, "PreferencesDataSet:New")
+            End Try
 
             ' The flag is raised only when no config file existed. The isSmartNotes constructor
             ' checks it after this constructor returns and applies its own first-run values.
