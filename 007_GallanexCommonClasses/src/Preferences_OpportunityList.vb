@@ -1271,7 +1271,7 @@ Public Class Preferences_OpportunityList
             NewTable.Rows.Add(NewRow)
 
             NewRow = NewTable.NewRow()
-            NewRow("PreferenceName") = "Products.SetName.Se12"
+            NewRow("PreferenceName") = "Products.SetName.Set12"
             NewRow("PreferenceValue") = "Bundle 12"
             NewTable.Rows.Add(NewRow)
 
