@@ -312,6 +312,7 @@ Public Class Preferences_Services_Email
         End Try
     End Function
     Public Function SetValue(ByVal AttributeName As String, ByVal Value As String) As String
+        Dim Saving As Boolean = False
         Try
             Dim results As DataRow = _
                 oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
@@ -319,9 +320,8 @@ Public Class Preferences_Services_Email
             If results Is Nothing Then
                 Dim NewRow As DataRow
                 NewRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                ' The new row stores the name as given while lookups trim it, so pass names
-                ' without surrounding spaces.
-                NewRow("PreferenceName") = AttributeName
+                ' The new row stores the trimmed name, the same form that lookups use.
+                NewRow("PreferenceName") = AttributeName.Trim
                 NewRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(NewRow)
             Else
@@ -341,14 +341,18 @@ Public Class Preferences_Services_Email
 
             ' No schema is written here, so the constructor reapplies the key after reading. The
             ' in-memory change stays even if this write fails.
+            Saving = True
             oDataSetConfig.WriteXml(AppConfigFilename)
             Return Value
         Catch ex As Exception
-            ' One retry after a 5 second pause. Only a successful first write returns Value. Every
-            ' path through this handler returns Nothing, including a successful retry.
+            ' A failure before the write returns Nothing. A failed write gets one retry after a
+            ' 5 second pause: a successful retry returns Value, a failed retry Nothing.
+            Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet" & ":SetValue")
+            If Not Saving Then Return Nothing
             Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
+                Return Value
             Catch exII As Exception
                 Gallanex.Common.Utilities.LogError.Write(exII, "PreferencesDataSet" & ":SetValue")
                 Return Nothing
