@@ -579,9 +579,8 @@ Public Class Preferences_SocialNetworking
             If ConfigRow Is Nothing Then
                 Dim DataRowInsert As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
 
-                ' A new row is stored under the name exactly as passed. Only the lookup above uses
-                ' the trimmed name.
-                DataRowInsert("PreferenceName") = AttributeName
+                ' A new row is stored under the trimmed name, the one the lookup above uses.
+                DataRowInsert("PreferenceName") = AttributeName.Trim
                 DataRowInsert("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(DataRowInsert)
             Else

@@ -592,7 +592,7 @@ Public Class Preferences_SocialNetworking
             Dim RowConfig As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim) ' find existing row
             If RowConfig Is Nothing Then 'create new row
                 Dim DataRowConfig As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                DataRowConfig("PreferenceName") = AttributeName
+                DataRowConfig("PreferenceName") = AttributeName.Trim
                 DataRowConfig("PreferenceValue") = Value
                 ' The row is added through Tables(0) while the lookup goes by table name. Both
                 ' refer to the same table only while the file holds that single table.

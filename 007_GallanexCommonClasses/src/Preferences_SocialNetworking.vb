@@ -515,7 +515,7 @@ Public Class Preferences_SocialNetworking
             If oRow Is Nothing Then
                 Dim newrow As DataRow
                 newrow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                newrow("PreferenceName") = AttributeName
+                newrow("PreferenceName") = AttributeName.Trim
                 newrow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(newrow)
             Else
