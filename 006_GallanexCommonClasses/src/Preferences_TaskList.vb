@@ -721,8 +721,10 @@ Public Class Preferences_TaskList
             Return Value
         Catch ex As Exception
             ' One retry after a second. Nothing is returned on this path even when the retry
-            ' write works, and the new value stays in memory whether or not it reached disk.
+            ' write works, and the new value stays in memory whether or not it reached disk. With no
+            ' config table loaded nothing is written.
             Write(ex, "PreferencesDataSet:SetValue")
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then Return Nothing
             Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

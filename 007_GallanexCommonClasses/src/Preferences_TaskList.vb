@@ -752,8 +752,10 @@ Public Class Preferences_TaskList
             Return Value
         Catch ex As Exception
             ' After a failed write it waits 3 seconds and tries once more. Nothing is returned
-            ' whether or not that retry succeeds, so callers cannot tell the two cases apart.
+            ' whether or not that retry succeeds, so callers cannot tell the two cases apart. With
+            ' no config table loaded nothing is written.
             Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then Return Nothing
             System.Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)

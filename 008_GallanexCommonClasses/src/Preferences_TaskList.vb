@@ -760,8 +760,10 @@ Public Class Preferences_TaskList
             Return Value
         Catch ex As Exception
             ' Reached for any failure above, including a failed write. It retries the whole
-            ' dataset once after 3 s. Nothing is returned whether or not the retry succeeds.
+            ' dataset once after 3 s. Nothing is returned whether or not the retry succeeds. With
+            ' no config table loaded nothing is written.
             LogError.Write(ex, "PreferencesDataSet:SetValue")
+            If oDataSetConfig.Tables(ConfigTableName) Is Nothing Then Return Nothing
             System.Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(Me.AppConfigFilename)
