@@ -239,7 +239,8 @@ Public Class Preferences_View
       ' This must follow the PreferenceFolder assignment. The CurrentDatabaseName setter builds
       ' its folder path from PreferenceFolder, and the config path needs both values.
       Me.CurrentDatabaseName = sDatabaseName
-      Me.ImpactSharedPreferences = ImpactSharedPreferences
+      ' Without a shared folder the local files are used.
+      Me.ImpactSharedPreferences = ImpactSharedPreferences AndAlso sPreferenceFolderShared <> String.Empty
       If System.IO.File.Exists(Me.ConfigFilenameCurrentDatabase) = False Then
         CreateConfigXMlFile()
       End If
@@ -252,6 +253,7 @@ Public Class Preferences_View
       Catch en As Exception
         ' something went wrong when reading the xml file
         ' likely corrupted
+        oDataSetConfig.Reset()
         File.Delete(Me.ConfigFilenameCurrentDatabase)
         CreateConfigXMlFile()
         ' If the rebuilt file also fails to load, the outer handler only logs it. The table is
@@ -420,7 +422,7 @@ Public Class Preferences_View
       Dim row As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim())
       If row Is Nothing Then
         Dim rowNew As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-        rowNew("PreferenceName") = AttributeName
+        rowNew("PreferenceName") = AttributeName.Trim()
         rowNew("PreferenceValue") = Value
         oDataSetConfig.Tables(0).Rows.Add(rowNew)
         changed = True
@@ -450,10 +452,11 @@ Public Class Preferences_View
     Catch ex As Exception
 
       ' Waits one second and retries the write once. Any exception makes the function return
-      ' Nothing, even if the retry succeeds, and the in-memory change is kept either way.
+      ' Nothing, even if the retry succeeds, and the in-memory change is kept either way. With no
+      ' config table loaded nothing is written.
       Thread.Sleep(1000)
       Try
-        oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
+        If oDataSetConfig.Tables(ConfigTableName) IsNot Nothing Then oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
       Catch exx As Exception
         LogError.Write(exx, "PreferencesDataSet:SetValue")
         Return Nothing

@@ -179,7 +179,8 @@ Public Class Preferences_View
             Me.CurrentDatabaseName = sDatabaseName
 
             ' The table is not loaded yet, so this sets only the field that picks the config path.
-            Me.SharedPreferences = lSharedPreferences
+            ' Without a shared folder the local files are used.
+            Me.SharedPreferences = lSharedPreferences AndAlso sPreferenceFolderShared <> String.Empty
 
             If System.IO.File.Exists(Me.ConfigFilenameCurrentDatabase) = False Then
                 CreateConfigXMlFile()
@@ -192,6 +193,7 @@ Public Class Preferences_View
             Catch ex As Exception
                 ' An unreadable file is replaced with defaults, so every stored value for this
                 ' view is lost.
+                oDataSetConfig.Reset()
                 System.IO.File.Delete(Me.ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
                 oDataSetConfig.ReadXml(Me.ConfigFilenameCurrentDatabase)
@@ -200,7 +202,7 @@ Public Class Preferences_View
 
             ' Set again now that the table exists, so the passed value overrides whatever the file
             ' held and is written back.
-            Me.SharedPreferences = lSharedPreferences
+            Me.SharedPreferences = lSharedPreferences AndAlso sPreferenceFolderShared <> String.Empty
 
         Catch ex As System.Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:New")
@@ -327,11 +329,11 @@ Public Class Preferences_View
         Dim oNewDataRow As System.Data.DataRow
         Dim ii As Integer
         Try
-            ' The name is trimmed only for the lookup; a new row keeps the name as passed.
+            ' The name is trimmed for the lookup and for a new row.
             oDataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If oDataRow Is Nothing Then
                 oNewDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewDataRow("PreferenceName") = AttributeName
+                oNewDataRow("PreferenceName") = AttributeName.Trim
                 oNewDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oNewDataRow)
             Else
@@ -363,7 +365,7 @@ Public Class Preferences_View
             ' retry's error is logged.
             System.Threading.Thread.Sleep(5000)
             Try
-                oDataSetConfig.WriteXml(Me.ConfigFilenameCurrentDatabase)
+                If oDataSetConfig.Tables(ConfigTableName) IsNot Nothing Then oDataSetConfig.WriteXml(Me.ConfigFilenameCurrentDatabase)
             Catch ex2 As Exception
                 Gallanex.Common.Utilities.LogError.Write(ex2, "PreferencesDataSet:SetValue")
                 Return Nothing

@@ -144,6 +144,7 @@ Public Class Preferences_View
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New System.Data.DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             Catch ex As Exception
+                oDataSetConfig.Reset()
                 System.IO.File.Delete(ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
@@ -328,10 +329,11 @@ Public Class Preferences_View
         Catch ex As Exception 'Saving in the same time
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "PreferencesDataSet:SetValue")
             ' On any failure, waits one second and tries the write once more. Nothing is returned
-            ' either way, and the in-memory change is kept.
+            ' either way, and the in-memory change is kept. With no config table loaded nothing is
+            ' written.
             System.Threading.Thread.Sleep(1000)
             Try
-                oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
+                If oDataSetConfig.Tables(ConfigTableName) IsNot Nothing Then oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
             Catch f As Exception
                 Global.Gallanex.Common.Utilities.LogError.Write(f, "PreferencesDataSet:SetValue")
                 Return Nothing
