@@ -59,16 +59,20 @@ Public MustInherit Class PropertyEditorBase
                         ' Reset before each showing so that an Escape from an earlier edit
                         ' does not discard this one.
                         m_EscapePressed = False
-                        If TypeOf m_EditControl Is System.Windows.Forms.Form Then
-                            ' A Form opens as a modal dialog. Any other control opens as a
-                            ' drop-down that stays open until CloseDropDown is called.
-                            IEditorService.ShowDialog(CType(m_EditControl, System.Windows.Forms.Form))
-                        Else
-                            IEditorService.DropDownControl(m_EditControl)
-                        End If
-                        ' Escape keeps the old value without consulting the subclass.
-                        If m_EscapePressed Then Return value
-                        Return GetEditedValue(m_EditControl, PropertyName, value)
+                        Try
+                            If TypeOf m_EditControl Is System.Windows.Forms.Form Then
+                                ' A Form opens as a modal dialog. Any other control opens as a
+                                ' drop-down that stays open until CloseDropDown is called.
+                                IEditorService.ShowDialog(CType(m_EditControl, System.Windows.Forms.Form))
+                            Else
+                                IEditorService.DropDownControl(m_EditControl)
+                            End If
+                            ' Escape keeps the old value without consulting the subclass.
+                            If m_EscapePressed Then Return value
+                            Return GetEditedValue(m_EditControl, PropertyName, value)
+                        Finally
+                            m_EditControl.Dispose()
+                        End Try
                     End If
                 End If
             End If
