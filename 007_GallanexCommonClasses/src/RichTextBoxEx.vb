@@ -301,7 +301,7 @@ Public Class RichTextBoxEx
             retval = RichTextBoxEx.SendMessage(Me.Handle, RichTextBoxEx.EM_SETCHARFORMAT, RichTextBoxEx.SCF_SELECTION, wpar)
             Marshal.FreeCoTaskMem(wpar)
 
-            If retval = 0 Then
+            If retval <> 0 Then
                 Return True
             Else
                 Return False
@@ -324,7 +324,7 @@ Public Class RichTextBoxEx
             retval = RichTextBoxEx.SendMessage(Me.Handle, RichTextBoxEx.EM_SETCHARFORMAT, RichTextBoxEx.SCF_SELECTION, wpar)
             Marshal.FreeCoTaskMem(wpar)
 
-            If retval = 0 Then
+            If retval <> 0 Then
                 Return True
             Else
                 Return False
@@ -383,7 +383,7 @@ Public Class RichTextBoxEx
             retval = RichTextBoxEx.SendMessage(Me.Handle, RichTextBoxEx.EM_SETCHARFORMAT, RichTextBoxEx.SCF_SELECTION, wpar)
             Marshal.FreeCoTaskMem(wpar)
 
-            If retval = 0 Then
+            If retval <> 0 Then
                 Return True
             Else
                 Return False
