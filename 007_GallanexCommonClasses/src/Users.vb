@@ -59,7 +59,7 @@ Public Class Users
                                     ByVal cContactList As Act.Framework.Contacts.ContactList,
                                     ByVal sEntityName As String) As Act.Framework.Contacts.ContactList
         Try
-            Dim frm As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, sEntityName)
+            Using frm As New Gallanex.Common.Views.frmSelectGroupCompany(HostFramework, sEntityName)
 
             'Get selected list for merge action
             frm.SelectedUsers = cContactList
@@ -67,6 +67,7 @@ Public Class Users
             If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Return (frm.SelectedUsers)
             End If
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

@@ -69,16 +69,16 @@ Public Class Users
     ''' </summary>
     Public Shared Function GetUsers(ByVal HostFramework As ActFramework, ByVal cContactList As Framework.Contacts.ContactList, ByVal sEntityName As String) As ContactList
         Try
-            Dim objSelectionForm As Views.frmSelectGroupCompany
-            objSelectionForm = New Views.frmSelectGroupCompany(HostFramework, sEntityName)
-            ' Starts the dialog with the caller's current selection.
-            objSelectionForm.SelectedUsers = cContactList
-            objSelectionForm.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.User
+            Using objSelectionForm As New Views.frmSelectGroupCompany(HostFramework, sEntityName)
+                ' Starts the dialog with the caller's current selection.
+                objSelectionForm.SelectedUsers = cContactList
+                objSelectionForm.SelectedEntityType = Views.frmSelectGroupCompany.EntityType.User
 
-            ' Any result other than OK returns Nothing, not the list passed in.
-            If objSelectionForm.ShowDialog = DialogResult.OK Then
-                Return objSelectionForm.SelectedUsers
-            End If
+                ' Any result other than OK returns Nothing, not the list passed in.
+                If objSelectionForm.ShowDialog = DialogResult.OK Then
+                    Return objSelectionForm.SelectedUsers
+                End If
+            End Using
 
             Return Nothing
         Catch ex As Exception
