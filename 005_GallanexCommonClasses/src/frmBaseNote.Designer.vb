@@ -319,7 +319,7 @@ Partial Class frmBaseNote
         '
         'mnuNote_Delete
         '
-        Me.mnuNote_Delete.ImageIndex = 19
+        Me.mnuNote_Delete.ImageKey = "Delete.bmp"
         Me.mnuNote_Delete.Key = "mnuNote_Delete"
         Me.mnuNote_Delete.Name = "mnuNote_Delete"
         Me.mnuNote_Delete.Text = "Delete"
