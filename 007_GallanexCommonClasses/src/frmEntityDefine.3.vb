@@ -61,8 +61,9 @@ Partial Public Class frmEntityDefine
                     ' exists.
                     If Not IO.File.Exists(LogError.DisplayErrorsFileName) Then
                         'Remove the gallanex relation table.
-                        For Each ced As CustomEntityDescriptor In Me.uicboCustomTables.Items
-                            If ced.Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
+                        For Each obj As Object In Me.uicboCustomTables.Items
+                            Dim ced As CustomEntityDescriptor = TryCast(obj, CustomEntityDescriptor)
+                            If ced IsNot Nothing AndAlso ced.Name.ToString.ToUpper = ACTData.GALLANEX_RELATION_ENTITY_NAME.ToString.ToUpper Then
                                 ' Exit For is required because removing from Items while For Each
                                 ' is still enumerating it would throw on the next step. Only the
                                 ' first match is removed.
@@ -140,8 +141,9 @@ Partial Public Class frmEntityDefine
                     ' in the list, so the list is also searched by name, ignoring case.
                     Me.uicboCustomTables.SelectedItem = EntityDescriptor
                     Dim i As Integer = 0
-                    For Each item As CustomEntityDescriptor In Me.uicboCustomTables.Items
-                        If item.Name.ToUpper = Me.EntityDescriptor.Name.ToUpper Then
+                    For Each obj As Object In Me.uicboCustomTables.Items
+                        Dim item As CustomEntityDescriptor = TryCast(obj, CustomEntityDescriptor)
+                        If item IsNot Nothing AndAlso item.Name.ToUpper = Me.EntityDescriptor.Name.ToUpper Then
                             Me.uicboCustomTables.SelectedIndex = i
                             Exit For
                         End If
@@ -216,13 +218,13 @@ Partial Public Class frmEntityDefine
                 If selectedIndex < 0 And Me.uicboCustomTables.Items.Count > 0 Then
                     AddHandler Me.uicboCustomTables.SelectedIndexChanged, AddressOf uicboCustomTables_SelectedIndexChanged
                     Me.uicboCustomTables.SelectedIndex = 0
-                    EntityDescriptor = CType(Me.uicboCustomTables.SelectedItem, CustomEntityDescriptor)
+                    EntityDescriptor = TryCast(Me.uicboCustomTables.SelectedItem, CustomEntityDescriptor)
 
                     'Populate the Grid with the dsstructure
-                    If SupportSecurity Then
+                    If EntityDescriptor IsNot Nothing AndAlso SupportSecurity Then
                         Dim fdm As New Act.Framework.Database.FieldDescriptorManager(HostFramework)
                         dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, fdm, EntityDescriptor)
-                    Else
+                    ElseIf EntityDescriptor IsNot Nothing Then
                         dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, Me.EntityManager, EntityDescriptor)
                     End If
 
@@ -230,7 +232,7 @@ Partial Public Class frmEntityDefine
                     ' The index captured at the start is restored after the name-based selection
                     ' above, so it takes precedence. The handler is still detached, so this raises
                     ' no event.
-                    Me.uicboCustomTables.SelectedIndex = selectedIndex
+                    If selectedIndex < Me.uicboCustomTables.Items.Count Then Me.uicboCustomTables.SelectedIndex = selectedIndex
 
                     ' Restore the handler for the selection
                     AddHandler Me.uicboCustomTables.SelectedIndexChanged, AddressOf uicboCustomTables_SelectedIndexChanged
@@ -368,6 +370,8 @@ Partial Public Class frmEntityDefine
                         Me.dsEntities.Tables("CustomViews").AcceptChanges()
                     End With
 
+                Else
+                    Return False
                 End If
 
                 'Setup the new view
