@@ -26,7 +26,7 @@ Partial Public Class frmEntityDefine
                     ' LogOn failures are caught and shown above, so a wrong user name or password
                     ' leaves IsLoggedOn False and nothing is deleted.
                     If loginFrame.IsLoggedOn = True Then
-                        canediT = ACTData.CanUserModifyDatabase(HostFramework)
+                        canediT = ACTData.CanUserModifyDatabase(loginFrame)
                         If canediT = True Then
                             ' The second framework only confirms the credentials, so it is logged
                             ' off before the delete prompt and never used for the delete itself.
@@ -179,7 +179,8 @@ Partial Public Class frmEntityDefine
             ' open, but the event is still raised. Cancel exits above without raising it.
             RaiseEvent EntityDefineSaved()
         Catch ex As Exception
-
+            LogError.Write(ex, "uiBtnClose_Click")
+            MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
