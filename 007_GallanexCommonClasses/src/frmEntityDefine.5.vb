@@ -30,6 +30,7 @@ Partial Public Class frmEntityDefine
 
 
             End If
+            dialog.Dispose()
 
         Catch ex As Exception
             ' Errors are logged and not rethrown, so this window stays open.
@@ -72,6 +73,7 @@ Partial Public Class frmEntityDefine
                     ' This form is built only for its constructor's work on the layout file and is
                     ' never shown.
                     Dim t As New frmSubEntityItemEditGallanex(HostFramework, Utilities.GallanexEnumorators.EntityViewMode.View, Utilities.GallanexEnumorators.EntityTabMode.Tabbed, EntityManager, Nothing, Nothing, Nothing, Nothing, Nothing, ToolOptions, Preferences, filename)
+                    t.Dispose()
                     t = Nothing
                 End If
 
@@ -85,6 +87,7 @@ Partial Public Class frmEntityDefine
                 End If
 
             End If
+            filter.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "EditForm")
