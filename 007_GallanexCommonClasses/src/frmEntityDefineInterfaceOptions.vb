@@ -130,7 +130,9 @@ Public Class frmEntityDefineInterfaceOptions
                 Dim NewTempIconPath As String = Preferences.PreferenceFolderShared & EntityDescriptor.Name & ".jpg"
                 If System.IO.File.Exists(NewTempIconPath) Then
                     Using fs1 As New FileStream(NewTempIconPath, FileMode.Open)
-                        Me.btnImage.Image = System.Drawing.Image.FromStream(fs1)
+                        Using StreamImage As System.Drawing.Image = System.Drawing.Image.FromStream(fs1)
+                            Me.btnImage.Image = New Bitmap(StreamImage)
+                        End Using
                     End Using
                 End If
 
