@@ -147,6 +147,7 @@ Public Class frmEntitySelect
                         Dim DefineForm As New frmEntityDefine(Me.HostApplication, Me.HostFramework, CustomEntityDescriptor, Me.AvailViews, EntityTemplates.TemplateName, EntityTemplates.TemplateLocation, HasTemplate, Me.Preferences, True)
 
                         DefineForm.ShowDialog()
+                        DefineForm.Dispose()
 
                         ' This save runs whatever the define form returns, because AvailViews was
                         ' handed to it.
@@ -163,6 +164,7 @@ Public Class frmEntitySelect
                     End If
                 End If
             End If
+            EntityTemplates.Dispose()
 
             ' Runs even when the template dialog was cancelled or refused.
             Me.RefreshUI()

@@ -136,6 +136,7 @@ Public Class frmEntitySelect
                         Dim oFrm As New frmEntityDefine(Me.HostApplication, Me.HostFramework, customEntityDescriptor, Me.AvailViews, frmNewTable.TemplateName, frmNewTable.TemplateLocation, newTable, Me.Preferences, True)
 
                         oFrm.ShowDialog()
+                        oFrm.Dispose()
 
                         ' This saves AvailViews as it stands after frmEntityDefine closes,
                         ' whatever that dialog returned.
@@ -154,6 +155,7 @@ Public Class frmEntitySelect
                 End If
 
             End If
+            frmNewTable.Dispose()
 
             ' This runs on every path, including cancel, and reloads the list from the saved
             ' preferences.

@@ -143,6 +143,7 @@ Public Class frmEntitySelect
 
                         Dim frmDefinetable As New frmEntityDefine(Me.HostApplication, Me.HostFramework, oEntityDescriptor, Me.oDSSubEntities, oEntitiesfrm.TemplateName, oEntitiesfrm.TemplateLocation, bCopyFromTemplate, Me.Preferences, True)
                         frmDefinetable.ShowDialog()
+                        frmDefinetable.Dispose()
                         'Flush settings to local file
                         Me.ToolkitPreferences.SaveSubEntitiesDataSet(oDSSubEntities)
 
@@ -157,6 +158,7 @@ Public Class frmEntitySelect
                     End If
                 End If
             End If
+            oEntitiesfrm.Dispose()
 
             'Refresh list of views that may have been added
             Call RefreshUI()

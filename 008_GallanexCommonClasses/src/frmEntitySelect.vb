@@ -123,6 +123,7 @@ Public Class frmEntitySelect
                                         TemplateDlg.TemplateLocation, AssignedSchema, Preferences, True)
 
                     EntityDefinition.ShowDialog()
+                    EntityDefinition.Dispose()
                     ' AvailViews is handed to the define dialog and then saved whatever that
                     ' dialog returned.
                     ToolkitPreferences.SaveModulesDataSet(HostFramework, AvailViews)
@@ -137,6 +138,7 @@ Public Class frmEntitySelect
                     End If
                 End If
             End If
+            TemplateDlg.Dispose()
             ' Reloads the list from preferences on every path, including refusals, and rebinds the
             ' grid to a new table.
             RefreshUI()
