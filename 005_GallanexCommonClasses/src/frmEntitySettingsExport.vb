@@ -125,6 +125,7 @@ Public Class frmEntitySettingsExport
                     End If
                 End If
             End If
+            oFileDLG.Dispose()
 
         Catch ex As Exception
             LogError.Write(ex, "btnOK_Click")

@@ -115,6 +115,7 @@ Public Class frmEntitySettingsExport
                     End If
                 End If
             End If
+            SaveFileDialog.Dispose()
 
         Catch ex As Exception
             ' Errors are logged without a message, and the dialog stays open.

@@ -144,6 +144,7 @@ Public Class frmEntitySettingsExport
                 End If
 
             End If
+            SaveFileDialog.Dispose()
 
 
         Catch ex As Exception

@@ -100,6 +100,7 @@ Public Class frmEntitySettingsExport
                 End If
 
             End If
+            saveFileDialog.Dispose()
 		Catch ex As Exception
 			' Errors here are logged but not shown, and the dialog stays open.
 			LogError.Write(ex, "btnOK_Click")
