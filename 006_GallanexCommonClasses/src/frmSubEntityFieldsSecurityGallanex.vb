@@ -15,6 +15,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
     ''' Edit and double-click handlers pass them to the editor.
     ''' </summary>
     Private gUserFieldSecurityItem, gTeamFieldSecurityItem As Act.Framework.Database.FieldSecurityAccessListItem
+    Private DatabaseLocked As Boolean
 
 #Region "Loads, Closing & Steps"
 
@@ -31,6 +32,8 @@ Public Class frmSubEntityFieldsSecurityGallanex
         ' The lock is taken here, before the form is shown, and only UnlockDatabase releases it.
         ' Callers must close the form to release it.
         LockDatabase()
+        ' Without the lock the default permission is shown but cannot be changed.
+        If Not DatabaseLocked Then Me.cboAccess.Enabled = False
 
         Try
             ' These three strings must match the literals in cboAccess_SelectedIndexChanged
@@ -117,6 +120,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
             Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
 
             gHostFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.FieldConfiguration)
+            DatabaseLocked = True
 
         Catch Ex As Exception
             LogError.Write(Ex, "LockDatabase")
@@ -148,7 +152,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
 
         Try
             ' The handler is detached while prompting, so that reverting the combo in the No
-            ' branch does not run this handler again. It is reattached at the end.
+            ' branch does not run this handler again. It is reattached in Finally, also after an error.
             RemoveHandler Me.cboAccess.SelectedIndexChanged, AddressOf cboAccess_SelectedIndexChanged
 
             If MessageBox.Show("Do you want to change the default permission for all users?", "Security", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
@@ -191,11 +195,11 @@ Public Class frmSubEntityFieldsSecurityGallanex
 
             End If
 
-            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf cboAccess_SelectedIndexChanged
-
         Catch ex As Exception
             LogError.Write(ex, "cboAccess_SelectedIndexChanged")
 
+        Finally
+            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf cboAccess_SelectedIndexChanged
         End Try
 
     End Sub

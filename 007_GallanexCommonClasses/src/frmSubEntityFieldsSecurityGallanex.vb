@@ -22,6 +22,8 @@ Public Class frmSubEntityFieldsSecurityGallanex
     Private FieldDescriptor As Act.Framework.Database.FieldDescriptor
     Private FieldDescriptorManager As Act.Framework.Database.FieldDescriptorManager
 
+    Private DatabaseLocked As Boolean
+
 #End Region
 
 #Region " Constructor "
@@ -41,6 +43,9 @@ Public Class frmSubEntityFieldsSecurityGallanex
         ' Lock before reading the default. Finish, Cancel, Back and the Closing handler all call
         ' UnlockDatabase, so Finish and Cancel unlock once and then again on Closing.
         Me.LockDatabase()
+        If Not Me.DatabaseLocked Then
+            Me.cboAccess.Enabled = False
+        End If
 
         Try
             ' These labels are matched as literal strings below and in the change handler, so all
@@ -173,9 +178,10 @@ Public Class frmSubEntityFieldsSecurityGallanex
                         Me.cboAccess.SelectedItem = "Full Access"
                 End Select
             End If
-            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf Me.cboAccess_SelectedIndexChanged
         Catch ex As Exception
             LogError.Write(ex, "cboAccess_SelectedIndexChanged")
+        Finally
+            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf Me.cboAccess_SelectedIndexChanged
         End Try
     End Sub
 
@@ -188,6 +194,7 @@ Public Class frmSubEntityFieldsSecurityGallanex
             ' Notifications are suspended before taking the lock.
             DescriptorBaseManager.SuspendNotification()
             Me.HostFramework.Database.LockDatabase(DatabaseLockReason.SecurityConfiguration)
+            Me.DatabaseLocked = True
         Catch ex As Exception
             LogError.Write(ex, "LockDatabase")
         End Try
