@@ -83,8 +83,8 @@ Partial Public Class frmSubEntityItemEditGallanex
 
         MyBase.New()
 
-        ' The name stays empty unless the file exists. A missing file passed in is therefore
-        ' reported by PopulateControls as "No file name passed".
+        ' The name stays empty until the passed name is stored below. A missing file passed in
+        ' is then reported by PopulateControls with its name.
         Me.CurrentLayoutFileName = String.Empty
 
         'This call is required by the Windows Form Designer.
@@ -118,6 +118,10 @@ Partial Public Class frmSubEntityItemEditGallanex
             If CurrentLayoutFileExists(CurrentLayoutFileName) Then
 
                 Me.CurrentLayoutFileName = CurrentLayoutFileName
+
+            Else
+
+                Me.CurrentLayoutFileName = If(CurrentLayoutFileName, String.Empty)
 
             End If
 
@@ -252,10 +256,9 @@ Partial Public Class frmSubEntityItemEditGallanex
                                 "You can make changes in the designer to correct this issue." & vbCr & vbCr &
                                 "Load the form without data?",
                                 "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
-                ' Only the form's direct child controls lose their bindings. Nested controls keep
-                ' theirs.
+                ' The form's child controls and all controls nested in them lose their bindings.
                 For Each ctrl As Control In Controls
-                    ctrl.DataBindings.Clear()
+                    ClearBindings(ctrl)
                 Next
                 Try
                     Show()
@@ -332,7 +335,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                 "Load the form without data?",
                                 "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 For Each ctrl As Control In Controls
-                    ctrl.DataBindings.Clear()
+                    ClearBindings(ctrl)
                 Next
                 Try
                     ' The result of this retry is ignored, and the caller always gets Cancel.
@@ -414,7 +417,6 @@ Partial Public Class frmSubEntityItemEditGallanex
                                               EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
                 RaiseEvent EventFormClose(Me, ea)
                 e.Cancel = ea.Cancel
-                Exit Sub
             ElseIf SaveChanges() Then
                 e.Cancel = False
                 ' ********** Raise a shoing form event. **********
@@ -423,7 +425,6 @@ Partial Public Class frmSubEntityItemEditGallanex
                                               EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
                 RaiseEvent EventFormClose(Me, ea)
                 e.Cancel = ea.Cancel
-                Exit Sub
             Else
                 ' A failed save keeps the form open.
                 e.Cancel = True
@@ -484,6 +485,13 @@ Partial Public Class frmSubEntityItemEditGallanex
 
     Private Sub ResetAbortResult()
         If DialogResult = DialogResult.Abort Then DialogResult = DialogResult.None
+    End Sub
+
+    Private Sub ClearBindings(ByVal parent As Control)
+        parent.DataBindings.Clear()
+        For Each child As Control In parent.Controls
+            ClearBindings(child)
+        Next
     End Sub
 
     ''' <summary>
