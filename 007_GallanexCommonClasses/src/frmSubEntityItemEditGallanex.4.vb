@@ -264,9 +264,10 @@ Partial Public Class frmSubEntityItemEditGallanex
                     LogError.Write(ex, ex.Message)
                 End If
             Catch ex As Exception
+                LogError.Write(ex, "OpenDesigner")
             End Try
 
-            ' Any other designer error is swallowed by the inner catch, so the form still
+            ' Any other designer error is logged by the inner catch, and the form still
             ' closes here.
             DialogResult = System.Windows.Forms.DialogResult.Ignore
             Me.Close()
