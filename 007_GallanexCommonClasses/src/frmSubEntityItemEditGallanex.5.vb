@@ -85,14 +85,13 @@ Partial Public Class frmSubEntityItemEditGallanex
 
                 UpdateNavBar()
 
+                ' This runs only when SaveChanges succeeded, so Current is the new item.
+                oCustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+
+                'Raise the event
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, oCustomEntityItemEventArgs)
+
             End If
-
-            ' This runs whether or not SaveChanges succeeded. When it did not, Current is still
-            ' the record that was showing.
-            oCustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-
-            'Raise the event
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, oCustomEntityItemEventArgs)
 
         Catch ex As Exception
 
@@ -373,8 +372,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                         Dim flgLoadedParent As Boolean
 
                         ' Each pass reads only the first bracketed token and must remove it from
-                        ' lcFormula through a Replace, or this loop never ends; the Company and
-                        ' Group cases below do no Replace.
+                        ' lcFormula through a Replace, or this loop never ends.
                         Do Until lcFormula.IndexOf("[") = -1
 
                             lcValues = String.Empty
@@ -481,8 +479,12 @@ Partial Public Class frmSubEntityItemEditGallanex
 
                                 Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
                                     'Future Use
+                                    flgCalculate = False
+                                    lcFormula = lcFormula.Replace("[" & lcOverRideField & "]", lcValues)
                                 Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
                                     'Future Use
+                                    flgCalculate = False
+                                    lcFormula = lcFormula.Replace("[" & lcOverRideField & "]", lcValues)
                                 Case Else
                                     flgLoadedParent = False
 
@@ -542,10 +544,19 @@ Partial Public Class frmSubEntityItemEditGallanex
                                         If ParentEntityManager IsNot Nothing Then
                                             If ParentEntityID.Substring(5).ToUpper = ParentEntityManager.ManagedEntity.DisplayName.ToUpper Then oParentEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(lcProspectField, ParentEntityManager)
                                         End If
-                                        ' No descriptor was found on either entity. lcValues is
-                                        ' still empty, so the token is removed with nothing and
-                                        ' calculation is turned off.
-                                        flgCalculate = False
+                                        If oParentEntityFieldDescriptor IsNot Nothing Then
+                                            lcValues = "0"
+                                            If oParentEntityFieldDescriptor.GetValue(ParentEntityItem) IsNot Nothing Then lcValues = oParentEntityFieldDescriptor.GetValue(ParentEntityItem)
+                                            If lcValues = String.Empty Then
+                                                lcValues = "0"
+                                                flgCalculate = False
+                                            End If
+                                        Else
+                                            ' No descriptor was found on either entity. lcValues is
+                                            ' still empty, so the token is removed with nothing and
+                                            ' calculation is turned off.
+                                            flgCalculate = False
+                                        End If
                                     End If
 
                                     lcFormula = lcFormula.Replace("[" & lcOverRideField & "]", lcValues)
@@ -561,7 +572,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                             oTotal = GetMathResults(oFunctionDR, lcFormula)
                             ' A Nothing result leaves the record untouched.
                             If oTotal IsNot Nothing Then
-                                flgChangesExist = UpdateMathFieldResults(oFunctionDR, oTotal, flgCalculate)
+                                flgChangesExist = UpdateMathFieldResults(oFunctionDR, oTotal, flgCalculate) Or flgChangesExist
                             End If
 
                         Catch ex As Exception
