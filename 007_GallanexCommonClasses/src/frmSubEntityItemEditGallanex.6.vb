@@ -75,7 +75,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                         Dim _ActiveOnLoadForm As String = oRow2("OverRideField").ToString
                         Dim _ActiveOnLoadFormField As String = String.Empty
                         Dim _oActiveOnLoadField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Nothing
-                        If Not _ActiveOnLoadForm Is Nothing Then
+                        If Not String.IsNullOrEmpty(_ActiveOnLoadForm) Then
                             If _ActiveOnLoadForm <> "[]" Then
                                 _ActiveOnLoadFormField = _ActiveOnLoadForm.Substring(_ActiveOnLoadForm.IndexOf("[") + 1, _ActiveOnLoadForm.IndexOf("]") - _ActiveOnLoadForm.IndexOf("[") - 1)
                                 _oActiveOnLoadField = CustomSubEntity.GetFieldDescriptorByAlias(_ActiveOnLoadFormField, EntityManager)
@@ -311,7 +311,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                                         ' default below is used.
                                                         Dim PositionID As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", EntityManager)
                                                         If PositionID.GetValue(EntityBindingSource.Current) Is Nothing = False Then
-                                                            Dim oRichTextBox As New RichTextBox
+                                                            Using oRichTextBox As New RichTextBox
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
                                                                 ' The parent is identified by entity name and by the
                                                                 ' ParentEntityID value as a string.
@@ -319,6 +319,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                                             Else
                                                                 _Value = Gallanex.Common.Utilities.Strings.StripNonNumeric(CustomSubEntity.GetValueFromParent(Me.HostFramework(), _FieldContactCompany, _Table.Substring(5), PositionID.GetValue(EntityBindingSource.Current).ToString(), ParentEntityItem, oRichTextBox))
                                                             End If
+                                                            End Using
                                                         Else
                                                             Select Case oFieldDescriptor.ACTFieldType
                                                                 Case ActGeneralFieldType.DateMandatory, ActGeneralFieldType.DateOptional, ActGeneralFieldType.TimeMandatory, ActGeneralFieldType.TimeOptional
