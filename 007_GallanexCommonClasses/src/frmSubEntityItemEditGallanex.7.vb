@@ -173,10 +173,10 @@ Partial Public Class frmSubEntityItemEditGallanex
                                 ' becomes 4. The rounded Decimal is then parsed into Int32.
                                 Dim dec As Decimal = Math.Round(Convert.ToDecimal(objResults.ToString))
                                 entityInt = Convert.ToInt32(dec.ToString)
-                            ElseIf objResults.GetType().ToString = "System.Integer" Then
+                            ElseIf objResults.GetType().ToString = "System.Int32" Then
                                 entityInt = CInt(objResults)
                             ElseIf objResults.ToString.IndexOf(".") <> -1 Then
-                                entityInt = objResults.ToString.Substring(0, objResults.ToString.IndexOf("."))
+                                entityInt = Convert.ToInt32(System.Math.Round(Convert.ToDecimal(objResults)))
                             Else
                                 entityInt = Convert.ToInt32(objResults.ToString)
                             End If
