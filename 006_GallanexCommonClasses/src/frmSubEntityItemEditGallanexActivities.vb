@@ -1764,8 +1764,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                         End If
 
                                         ' IsAlarmed is already True at this point. If the text
-                                        ' yields no number, the exception is swallowed and
-                                        ' LeadMinutes keeps its old value.
+                                        ' yields no number, the exception is logged and the
+                                        ' alarm is turned off.
                                         If ddlControl.SelectedItem Is Nothing Then
                                             Dim leadminutes As Integer = CType(Gallanex.Common.Utilities.Strings.StripNonNumeric(ddlControl.Text), Integer)
 
@@ -1792,6 +1792,12 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                     End If
 
                                 Catch ex As Exception
+                                    LogError.Write(ex, "SAVE:Alarm")
+                                    If Activity Is Nothing Then
+                                        ActivityTemplate.IsAlarmed = False
+                                    Else
+                                        Activity.IsAlarmed = False
+                                    End If
                                 End Try
                             Case "BannerColor".ToUpper
                                 If Activity Is Nothing Then
@@ -1970,6 +1976,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                 End If
             Catch ex As Exception
                 LogError.Write(ex, "ToolKitDesigner")
+            Finally
+                DesignerLayout.Dispose()
             End Try
 
             Me.DialogResult = DialogResult.Ignore

@@ -786,9 +786,9 @@ Public Class frmSubEntityItemEditGallanexActivities
                             Else
                                 For Each ltype In ddlAlarmDropDown.Items
                                     ' Only items named "<n> minutes" (0 to 30) can match. Longer
-                                    ' lead times fall through to the text below, which shows only
-                                    ' the largest whole unit: 60 gives "1 hours", 1440 gives "1
-                                    ' days", and 90 gives "1 hours".
+                                    ' lead times fall through to the text below, which shows the
+                                    ' largest unit that divides them evenly: 60 gives "1 hours",
+                                    ' 1440 gives "1 days", and 90 gives "90 minutes".
                                     If ltype.name.ToString = Me.Activity.LeadMinutes.ToString + " minutes" Then
                                         ddlAlarmDropDown.SelectedItem = ltype
                                         Exit For
@@ -797,10 +797,10 @@ Public Class frmSubEntityItemEditGallanexActivities
                                 Try
                                     If ddlAlarmDropDown.SelectedItem Is Nothing Then
                                         Dim lTimeSpan As TimeSpan = New TimeSpan(0, Me.Activity.LeadMinutes, 0)
-                                        If lTimeSpan.Days > 0 Then
+                                        If lTimeSpan.Days > 0 AndAlso Me.Activity.LeadMinutes Mod 1440 = 0 Then
                                             ddlAlarmDropDown.Text = New TimeSpan(0, Me.Activity.LeadMinutes, 0).Days.ToString + " days"
-                                        ElseIf New TimeSpan(0, Me.Activity.LeadMinutes, 0).Hours > 0 Then
-                                            ddlAlarmDropDown.Text = New TimeSpan(0, Me.Activity.LeadMinutes, 0).Hours.ToString + " hours"
+                                        ElseIf lTimeSpan.TotalHours >= 1 AndAlso Me.Activity.LeadMinutes Mod 60 = 0 Then
+                                            ddlAlarmDropDown.Text = CInt(lTimeSpan.TotalHours).ToString + " hours"
                                         Else
                                             ddlAlarmDropDown.Text = Me.Activity.LeadMinutes.ToString + " minutes"
                                         End If
@@ -1155,9 +1155,9 @@ Public Class frmSubEntityItemEditGallanexActivities
                                         ' Free text (no SelectedItem) is reduced to its digits.
                                         ' Text containing "DAY" multiplies by 1440, "HOUR" by 60,
                                         ' and anything else is taken as minutes: "2 days" gives
-                                        ' 2880, and a 90-minute lead shown as "1 hours" saves back
-                                        ' as 60. IsAlarmed is already True above, so unparsable
-                                        ' text leaves the alarm on with the previous LeadMinutes.
+                                        ' 2880, and a 90-minute lead shown as "90 minutes" saves
+                                        ' back as 90. Unparsable text is logged and turns the
+                                        ' alarm off.
                                         If cbAlarmDropDown.SelectedItem Is Nothing Then
                                             Dim lTotalMinutes As Integer = CInt(Gallanex.Common.Utilities.Strings.StripNonNumeric(CType(cControl, System.Windows.Forms.ComboBox).Text))
 
@@ -1175,6 +1175,8 @@ Public Class frmSubEntityItemEditGallanexActivities
                                         '---------------------------------------------------------------------------------------------------------
                                     End If
                                 Catch ex As Exception
+                                    LogError.Write(ex, "SAVE:Alarm")
+                                    Me.Activity.IsAlarmed = False
 
                                 End Try
 
@@ -1209,7 +1211,7 @@ Public Class frmSubEntityItemEditGallanexActivities
                                             Me.Activity.Attachment = Attachment1
                                         End If
                                     End If
-                                Else
+                                ElseIf Me.Activity.Attachment Is Nothing OrElse lFullPath <> Me.Activity.Attachment.DisplayName Then
                                     '------------------------------------------------------------------------------------------------------------
                                     Me.Activity.AttachmentToRemove = Me.Activity.Attachment
                                     '------------------------------------------------------------------------------------------------------------
@@ -1338,6 +1340,8 @@ Public Class frmSubEntityItemEditGallanexActivities
                 End If
             Catch ex As Exception
                 LogError.Write(ex, "ToolKitDesigner")
+            Finally
+                lDesigner.Dispose()
             End Try
             ' Reached after every designer outcome, including exceptions thrown by the designer
             ' dialog.
@@ -1452,12 +1456,13 @@ Public Class frmSubEntityItemEditGallanexActivities
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                ' After Remove, Current is already the next item. The Delete event therefore
-                ' carries that item, not the deleted one, and that item is the one updated. When
+                ' After Remove, Current is already the next item. The Delete event carries the
+                ' deleted item, and the item now current is the one updated. When
                 ' the list becomes empty the form closes.
+                Dim lDeletedItem As Object = EntityBindingSource.Current
                 EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim EI As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, EI)
+                Dim EI As New CustomEntityItemEventArgs(lDeletedItem, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(lDeletedItem, EI)
                 If Not EntityBindingSource.Current Is Nothing Then
                     EntityBindingSource.Current.Update()
                     Me.UpdateNavBar()
@@ -1810,10 +1815,10 @@ Public Class frmSubEntityItemEditGallanexActivities
                                         lisFirstRun = False 'Do not allow any further changes?
                                     End If
                                     lMathFormula = lMathFormula.Replace("[" + strParent + "]", lNewFieldContent)
-                                Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
-                                    Exit Select
-                                Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
-                                    Exit Select
+                                Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY), ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+                                    ' Not supported: the token is removed, so the loop ends, and the result is cleared.
+                                    lisFirstRun = False
+                                    lMathFormula = lMathFormula.Replace("[" + strParent + "]", lNewFieldContent)
                                 Case Else 'Get value from the parent that calls this (registration/lead)
                                     '--------------------------------------------------------------------
                                     Dim lCheckChildOnly As Boolean = False
@@ -1860,16 +1865,26 @@ Public Class frmSubEntityItemEditGallanexActivities
 
                                     Else
                                         'Check for parents parent
-                                        If Not Me.ParentEntityManager Is Nothing Then
+                                        If Not Me.ParentEntityManager Is Nothing AndAlso strA.Length >= 5 Then
                                             If strA.Substring(5).ToUpper = CType(Me.ParentEntityManager, CustomEntityManager(Of CustomSubEntityGallanex)).ManagedEntity.DisplayName.ToUpper Then
                                                 lParentFieldDescr = CustomSubEntity.GetFieldDescriptorByAlias(strResult, Me.ParentEntityManager)
                                             End If
                                         End If
 
                                         ' No descriptor was found in this entity or in the named
-                                        ' parent. The token is replaced by an empty string and the
-                                        ' result field is cleared.
-                                        lisFirstRun = False 'Do not allow any further changes?
+                                        ' parent. A field of the entity managed by ParentEntityManager
+                                        ' is read from ParentEntityItem; otherwise the token is
+                                        ' replaced by an empty string and the result field is cleared.
+                                        If Not lParentFieldDescr Is Nothing AndAlso Not Me.ParentEntityItem Is Nothing Then
+                                            If Not CType(lParentFieldDescr, MutableEntityFieldDescriptor).GetValue(Me.ParentEntityItem) Is Nothing Then
+                                                lNewFieldContent = CType(lParentFieldDescr, MutableEntityFieldDescriptor).GetValue(Me.ParentEntityItem)
+                                            Else
+                                                lNewFieldContent = "0"
+                                            End If
+                                            If lNewFieldContent = String.Empty Then lisFirstRun = False 'Do not allow any further changes?
+                                        Else
+                                            lisFirstRun = False 'Do not allow any further changes?
+                                        End If
                                     End If
                                     '------------------------------------------------------------------------------------
 
@@ -1882,10 +1897,10 @@ Public Class frmSubEntityItemEditGallanexActivities
                         '-------------------------------------------------------------------------------------------------------------
                         Try
                             Dim MyParser As New Bestcode.MathParser.MathParser
-                            ' Runs on the whole upper-cased expression, so every X becomes "*".
-                            ' That includes an X inside a parser function name: "MAX(1,2)" turns
-                            ' into "MA*(1,2)". It lets formula authors write "2 X 3" for "2 * 3".
-                            lMathFormula = lMathFormula.Replace("X", "*") 'Allow for x to be used as a multiplication symbol
+                            ' Runs on the whole upper-cased expression, so every X that is not
+                            ' part of a word becomes "*". An X inside a parser function name, as in
+                            ' "MAX(1,2)", is kept. It lets formula authors write "2 X 3" for "2 * 3".
+                            lMathFormula = System.Text.RegularExpressions.Regex.Replace(lMathFormula, "(?<![A-Z])X(?![A-Z])", "*") 'Allow for x to be used as a multiplication symbol
                             MyParser.Expression = lMathFormula
                             MyParser.OptimizationOn = True
                             Dim dblValue As Double
@@ -2086,7 +2101,11 @@ Public Class frmSubEntityItemEditGallanexActivities
                         Dim lOverRideContent As String = lrow("OverRideField").ToString
                         Dim lOverRideField As String = String.Empty
                         If Not lOverRideContent Is Nothing Then
-                            lOverRideField = lOverRideContent.Substring(lOverRideContent.IndexOf("[") + 1, lOverRideContent.IndexOf("]") - lOverRideContent.IndexOf("[") - 1)
+                            Try
+                                lOverRideField = lOverRideContent.Substring(lOverRideContent.IndexOf("[") + 1, lOverRideContent.IndexOf("]") - lOverRideContent.IndexOf("[") - 1)
+                            Catch ex As Exception
+
+                            End Try
                         End If
                         Dim lCustomFieldDescriptor As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(lOverRideField, Me.EntityManager)
                         If Not lCustomFieldDescriptor Is Nothing Then
@@ -2140,10 +2159,10 @@ Public Class frmSubEntityItemEditGallanexActivities
                                             End If
                                             lMathFormula = lMathFormula.Replace("[" + strParent + "]", lNewFieldContent)
                                             '----------------------------------------------------------------------------------
-                                        Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
-                                            Exit Select
-                                        Case ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
-                                            Exit Select
+                                        Case ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY), ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
+                                            ' Not supported: the token is removed, so the loop ends, and the result is cleared.
+                                            lisFirstRun = False
+                                            lMathFormula = lMathFormula.Replace("[" + strParent + "]", lNewFieldContent)
                                         Case Else
                                             '----------------------------------------------------------------------------------
                                             Dim lCheckChildOnly As Boolean = False
@@ -2151,8 +2170,10 @@ Public Class frmSubEntityItemEditGallanexActivities
                                             lParentFieldDescr = CustomSubEntity.GetFieldDescriptorByAlias(strResult, Me.EntityManager)
                                             If lParentFieldDescr Is Nothing Then
                                                 'Get parent
-                                                lParentFieldDescr = CustomSubEntity.GetFieldDescriptorByAlias(Me.HostFramework, strResult, strA.Substring(5))
-                                                lCheckChildOnly = True
+                                                If strA.Length >= 5 Then
+                                                    lParentFieldDescr = CustomSubEntity.GetFieldDescriptorByAlias(Me.HostFramework, strResult, strA.Substring(5))
+                                                    lCheckChildOnly = True
+                                                End If
                                             End If
 
                                             If Not lParentFieldDescr Is Nothing Then
@@ -2174,8 +2195,9 @@ Public Class frmSubEntityItemEditGallanexActivities
                                                         ' 0 and the result is still computed.
                                                         Dim ldrParentIDFieldDescr As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias("ParentEntityID", Me.EntityManager)
                                                         If Not CType(ldrParentIDFieldDescr, MutableEntityFieldDescriptor).GetValue(Me.EntityBindingSource.Current) Is Nothing Then
-                                                            Dim lrichtextbox As New RichTextBox
-                                                            lNewFieldContent = Gallanex.Common.Utilities.Strings.StripNonNumeric(CustomSubEntity.GetValueFromParent(Me.HostFramework, strResult, strA.Substring(5), CType(ldrParentIDFieldDescr, MutableEntityFieldDescriptor).GetValue(Me.EntityBindingSource.Current).ToString, Me.ParentEntityItem, lrichtextbox))
+                                                            Using lrichtextbox As New RichTextBox
+                                                                lNewFieldContent = Gallanex.Common.Utilities.Strings.StripNonNumeric(CustomSubEntity.GetValueFromParent(Me.HostFramework, strResult, strA.Substring(5), CType(ldrParentIDFieldDescr, MutableEntityFieldDescriptor).GetValue(Me.EntityBindingSource.Current).ToString, Me.ParentEntityItem, lrichtextbox))
+                                                            End Using
                                                         Else
                                                             lNewFieldContent = "0"
                                                         End If
@@ -2205,7 +2227,7 @@ Public Class frmSubEntityItemEditGallanexActivities
                                 '-------------------------------------------------------------------------------------------------------------
                                 Try
                                     Dim MyParser As New Bestcode.MathParser.MathParser
-                                    lMathFormula = lMathFormula.Replace("X", "*") 'Allow for x to be used as a multiplication symbol
+                                    lMathFormula = System.Text.RegularExpressions.Regex.Replace(lMathFormula, "(?<![A-Z])X(?![A-Z])", "*") 'Allow for x to be used as a multiplication symbol
                                     MyParser.Expression = lMathFormula
                                     MyParser.OptimizationOn = True
                                     Dim dblValue As Double

@@ -932,17 +932,15 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                                 Next
                                 Try
                                     If IA.SelectedItem Is Nothing Then
-                                        ' Picks the largest whole unit. For example, 2880 minutes
-                                        ' gives Days = 2, so the text is "2 days". 120 minutes
-                                        ' gives Hours = 2, so the text is "2 hours". 45 minutes
-                                        ' gives "45 minutes". Days wins whenever it is at least 1,
-                                        ' so the hours part is dropped: 1500 minutes shows as "1
-                                        ' days".
+                                        ' Picks the largest unit that divides the lead evenly. For
+                                        ' example, 2880 minutes gives "2 days", 120 minutes gives
+                                        ' "2 hours", 45 minutes gives "45 minutes", and 1500
+                                        ' minutes gives "25 hours".
                                         Dim tsTest As New TimeSpan(0, Me.Activity.LeadMinutes, 0)
-                                        If tsTest.Days > 0 Then
+                                        If tsTest.Days > 0 AndAlso Me.Activity.LeadMinutes Mod 1440 = 0 Then
                                             IA.Text = New TimeSpan(0, Me.Activity.LeadMinutes, 0).Days.ToString & " days"
-                                        ElseIf New TimeSpan(0, Me.Activity.LeadMinutes, 0).Hours > 0 Then
-                                            IA.Text = New TimeSpan(0, Me.Activity.LeadMinutes, 0).Hours.ToString & " hours"
+                                        ElseIf tsTest.TotalHours >= 1 AndAlso Me.Activity.LeadMinutes Mod 60 = 0 Then
+                                            IA.Text = CInt(tsTest.TotalHours).ToString & " hours"
                                         Else
                                             IA.Text = Me.Activity.LeadMinutes.ToString & " minutes"
                                         End If
@@ -1332,8 +1330,8 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                                         ' minutes. "2 days" strips to 2 and gives 2 × 1440 = 2880.
                                         ' "3 hours" gives 3 × 60 = 180. Anything else is taken as
                                         ' minutes. The conversion runs inside the local Try, so
-                                        ' text that cannot be converted leaves LeadMinutes
-                                        ' unchanged while IsAlarmed is already True.
+                                        ' text that cannot be converted is logged and turns the
+                                        ' alarm off.
                                         tempLead = Gallanex.Common.Utilities.Strings.StripNonNumeric(IA.Text)
                                         If IA.Text.ToUpper.Contains("DAY") Then
                                             tempLead = CType(Gallanex.Common.Utilities.Strings.StripNonNumeric(IA.Text), Double) * 1440
@@ -1348,7 +1346,8 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                                     End If
                                 End If
                             Catch ex As Exception
-
+                                LogError.Write(ex, "SAVE:Alarm")
+                                Activity.IsAlarmed = False
                             End Try
                         Case "BannerColor"
                             Activity.BannerColor = CType(cControl, Gallanex.Common.Classes.CustomControls.ColorButtonGallanex).SelectedColor
@@ -1380,7 +1379,7 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                                         Activity.Attachment = AttachmentNew
                                     End If
                                 End If
-                            Else
+                            ElseIf Activity.Attachment Is Nothing OrElse AttachmentPathLocal <> Activity.Attachment.DisplayName Then
                                 Activity.AttachmentToRemove = Activity.Attachment
                             End If
                         Case "Private"
@@ -1494,6 +1493,8 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
                 End If
             Catch Ex As Exception
                 LogError.Write(Ex, "ToolKitDesigner")
+            Finally
+                ToolKitDesigner.Dispose()
             End Try
             Me.DialogResult = Windows.Forms.DialogResult.Ignore
             Me.Close()
@@ -1614,11 +1615,12 @@ Public Class frmSubEntityItemEditGallanexActivities : Inherits Gallanex.Common.C
             Answer = MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If Answer = Windows.Forms.DialogResult.Yes Then
                 ' After Remove, Current is whichever item moved into place, or Nothing if the list
-                ' is now empty. The event args and the Update call below refer to that item, not
-                ' to the one removed.
+                ' is now empty. The event gets the removed item, kept before Remove; the Update
+                ' call below refers to the item now current.
+                Dim mDeleted As Object = EntityBindingSource.Current
                 EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim mEI As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, mEI)
+                Dim mEI As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(mDeleted, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(mDeleted, mEI)
                 ' When nothing is left in the list, the form closes.
                 If EntityBindingSource.Current IsNot Nothing Then
                     EntityBindingSource.Current.Update()
