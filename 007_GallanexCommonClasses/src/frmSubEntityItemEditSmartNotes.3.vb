@@ -127,17 +127,19 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 ' is captured.
                 Application.DoEvents()
 
-                Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
+                Try
+                    Me.PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
+                Finally
+                    'Reunhide 
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
+                        ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                    End If
 
-                'Reunhide 
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then
-                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-                End If
-
-                ' Restores what was hidden and the original back colour once the capture has been
-                ' taken.
-                Me.usrPanelNavBar.Visible = True
-                Me.BackColor = colThisBackColor
+                    ' Restores what was hidden and the original back colour once the capture has
+                    ' been taken, also when printing fails.
+                    Me.usrPanelNavBar.Visible = True
+                    Me.BackColor = colThisBackColor
+                End Try
 
 
             End If
