@@ -242,7 +242,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                                         FieldValue = "0"
                                                     End If
                                                 Else
-                                                    FieldValue = ""
+                                                    FieldValue = "0"
                                                 End If
 
                                             Else
