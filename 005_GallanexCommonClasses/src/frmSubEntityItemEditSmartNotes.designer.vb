@@ -143,7 +143,7 @@ Partial Class frmSubEntityItemEditSmartNotes
         '
         'mnuNote_Delete
         '
-        Me.mnuNote_Delete.ImageIndex = 19
+        Me.mnuNote_Delete.ImageIndex = 1
         Me.mnuNote_Delete.Key = "mnuNote_Delete"
         Me.mnuNote_Delete.Name = "mnuNote_Delete"
         Me.mnuNote_Delete.Text = "Delete"
