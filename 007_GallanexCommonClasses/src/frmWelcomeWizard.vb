@@ -220,8 +220,9 @@ Public Class frmWelcomeWizard
             End Try
             If bError Then
                 Try
-                    Dim x As New frmEntitySettingsPassword
-                    If x.ShowDialog = Windows.Forms.DialogResult.OK Then Password = x.getPassword
+                    Using x As New frmEntitySettingsPassword
+                        If x.ShowDialog = Windows.Forms.DialogResult.OK Then Password = x.getPassword
+                    End Using
                     asTableList = CustomSubEntity.GetCustomTableNamesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, Password)
                 Catch ex As Exception
                     ' After the second failure the path is cleared, so GoodZip is False until
@@ -286,8 +287,8 @@ Public Class frmWelcomeWizard
 
     ''' <summary>
     ''' Lists template names without extension from a fixed folder under My Documents: .dtb files in
-    ''' tables-only mode, .zip files otherwise. If the folder is missing, GetFiles throws and
-    ''' nothing here catches it.
+    ''' tables-only mode, .zip files otherwise. If the folder is missing, the list is left
+    ''' empty.
     ''' </summary>
     Private Sub PopulateTemplates()
         If chkTablsOnly.Checked Then
@@ -296,9 +297,11 @@ Public Class frmWelcomeWizard
             lstTemplates.Items.Clear()
             Dim strFolderName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\Gallanex.Templates\CustomView Templates\"
             Dim TemplateFolder As New IO.DirectoryInfo(strFolderName)
-            For Each fi As IO.FileInfo In TemplateFolder.GetFiles("*.dtb")
-                lstTemplates.Items.Add(JustFileNameNoExt(fi.Name))
-            Next
+            If TemplateFolder.Exists Then
+                For Each fi As IO.FileInfo In TemplateFolder.GetFiles("*.dtb")
+                    lstTemplates.Items.Add(JustFileNameNoExt(fi.Name))
+                Next
+            End If
             If lstTemplates.Items.Count = 0 Then
                 ' With no templates the user cannot leave this page except by browsing for a file.
                 wizSelectTemplate.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.False
@@ -316,9 +319,11 @@ Public Class frmWelcomeWizard
             lstTemplates.Items.Clear()
             Dim strFolderName As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\Gallanex.Templates\CustomView Templates\"
             Dim TemplateFolder As New IO.DirectoryInfo(strFolderName)
-            For Each fi As IO.FileInfo In TemplateFolder.GetFiles("*.zip")
-                lstTemplates.Items.Add(JustFileNameNoExt(fi.Name))
-            Next
+            If TemplateFolder.Exists Then
+                For Each fi As IO.FileInfo In TemplateFolder.GetFiles("*.zip")
+                    lstTemplates.Items.Add(JustFileNameNoExt(fi.Name))
+                Next
+            End If
             If lstTemplates.Items.Count = 0 Then
                 wizSelectTemplate.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.False
             Else
@@ -395,6 +400,8 @@ Public Class frmWelcomeWizard
             If chkTablsOnly.Checked Then
                 PictureBox1.Visible = False
                 uiBtnPreview.Visible = False
+                ' SelectedItem is Nothing after the list has been cleared.
+                If lstTemplates.SelectedItem Is Nothing Then Exit Sub
                 ' A list item is either a full path added by GetZipFile or a bare name from the
                 ' template folder. File.Exists tells them apart. A bare name gets the folder and
                 ' the extension appended.
@@ -414,6 +421,7 @@ Public Class frmWelcomeWizard
                 ' SelectedItem is Nothing after the list has been cleared.
                 If lstTemplates.SelectedItem = Nothing Then
                     wizSelectTemplate.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.False
+                    Exit Sub
                 Else
                     wizSelectTemplate.NextButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.True
 
@@ -502,8 +510,9 @@ Public Class frmWelcomeWizard
             End Try
             If bError Then
                 Try
-                    Dim x As New frmEntitySettingsPassword
-                    If x.ShowDialog = Windows.Forms.DialogResult.OK Then Password = x.getPassword
+                    Using x As New frmEntitySettingsPassword
+                        If x.ShowDialog = Windows.Forms.DialogResult.OK Then Password = x.getPassword
+                    End Using
                     asTableList = CustomSubEntity.GetFilesFromSettingsZip(HostFramework, Preferences.PreferenceFolderShared, ZipFileNameAndPath, Password, "PNG", True)
                 Catch ex As Exception
                     ZipFileNameAndPath = String.Empty
