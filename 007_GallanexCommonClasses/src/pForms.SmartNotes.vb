@@ -39,12 +39,12 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 Act.Framework.MutableEntities.MutableEntityFieldType.Password
 
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> "" Then
                             Dim str As String = Nothing
                             If objResults.GetType().ToString = "System.String" Then
                                 str = objResults.ToString
                             Else
-                                str = DirectCast(objResults, String)
+                                str = Convert.ToString(objResults)
                             End If
 
                             If bsfi.GetValue(EntityBindingSource.Current) <> str Then
@@ -97,7 +97,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                 Case Act.Framework.MutableEntities.MutableEntityFieldType.Number
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> "" Then
                             Dim str As Decimal = Nothing
                             If objResults.GetType().ToString = "System.String" Then
                                 str = Convert.ToDecimal(objResults.ToString)
@@ -125,7 +125,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                 Case Act.Framework.MutableEntities.MutableEntityFieldType.Money
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> "" Then
                             Dim str As Decimal = Nothing
                             If objResults.GetType().ToString() = "System.String" Then
                                 str = Convert.ToDecimal(objResults.ToString)
@@ -154,7 +154,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                 Case Act.Framework.MutableEntities.MutableEntityFieldType.Int
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> "" Then
                             Dim str As Integer = Nothing
                             If objResults.GetType().ToString = "System.String" Then
                                 str = Convert.ToInt32(objResults.ToString)
@@ -182,7 +182,7 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
                 Case Act.Framework.MutableEntities.MutableEntityFieldType.Bool
                     Try
-                        If isTxtExpressionGood And objResults <> Nothing Then
+                        If isTxtExpressionGood And objResults IsNot Nothing AndAlso objResults.ToString <> "" Then
                             Dim str As Boolean = Nothing
                             If objResults.GetType().ToString = "System.String" Then
                                 str = Convert.ToBoolean(objResults.ToString)
