@@ -137,7 +137,7 @@ Public Class usrAppointmentInvitationStatus
 
             ' The cell text must match the strings PopulateGrid writes exactly; rows with an empty
             ' status, such as users only added by lShowAllUses, get no icon.
-            Select Case e.Row.Cells("Invitation Status").Text
+            Select Case e.Row.Cells("InvitationStatus").Text
                 Case "Accepted"
                     ' Image keys must match the key names set on ImageListAppointments in the
                     ' designer, or no icon is shown.

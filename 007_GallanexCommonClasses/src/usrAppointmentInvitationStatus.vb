@@ -114,7 +114,7 @@ Public Class usrAppointmentInvitationStatus
     Private Sub GridEX_Users_FormattingRow(ByVal sender As Object, ByVal e As Janus.Windows.GridEX.RowLoadEventArgs) Handles GridEx.LoadingRow
         ' Only record rows carry a status; header and group rows are left as they are.
         If e.Row.RowType = Janus.Windows.GridEX.RowType.Record Then
-            Select Case e.Row.Cells("Invitation Status").Text
+            Select Case e.Row.Cells("InvitationStatus").Text
 
                 Case "Accepted"
                     ' Keys must match the names given to ImageListAppointments in the designer.

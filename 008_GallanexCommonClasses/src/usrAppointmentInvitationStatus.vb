@@ -96,7 +96,7 @@ Public Class usrAppointmentInvitationStatus
 
             ' The icon keys must match the key names set on ImageListAppointments. Unmatched text
             ' leaves the row without an icon.
-            Select Case e.Row.Cells("Invitation Status").Text
+            Select Case e.Row.Cells("InvitationStatus").Text
                 Case "Accepted"
                     e.Row.Cells("InvitationStatusIcon").ImageKey = "Green"
                 Case "Declined"
