@@ -1850,11 +1850,10 @@ Public Class frmSubEntityItemEditGallanex
 
                 UpdateNavBar()
 
+                ' Raised only when the save succeeded and the new item was added.
+                Dim ea1 As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, ea1)
             End If
-            ' Raised whether or not the save succeeded; after a failed save, Current is still the
-            ' previous item.
-            Dim ea1 As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, ea1)
         Catch ex As Exception
             LogError.Write(ex, "btnNew_Click")
         End Try

@@ -527,15 +527,15 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                                         Try
                                             If CType(cControl, ComboBox).SelectedItem Is Nothing Then
-                                                ' The fallback text keeps only the largest whole
-                                                ' unit. 1440 minutes gives "1 days", 2000 gives "1
-                                                ' days", 90 gives "1 hours" and 45 gives "45
-                                                ' minutes".
-                                                If New TimeSpan(0, ActivityTemplate.LeadMinutes, 0).Days > 0 Then
+                                                ' The fallback text keeps the largest unit that
+                                                ' divides the lead evenly. 1440 minutes gives "1
+                                                ' days", 2000 gives "2000 minutes", 90 gives "90
+                                                ' minutes" and 120 gives "2 hours".
+                                                If New TimeSpan(0, ActivityTemplate.LeadMinutes, 0).Days > 0 AndAlso ActivityTemplate.LeadMinutes Mod 1440 = 0 Then
                                                     CType(cControl, ComboBox).Text = New TimeSpan(0, ActivityTemplate.LeadMinutes, 0).Days.ToString & " days"
                                                 Else
-                                                    If New TimeSpan(0, ActivityTemplate.LeadMinutes, 0).Hours > 0 Then
-                                                        CType(cControl, ComboBox).Text = New TimeSpan(0, ActivityTemplate.LeadMinutes, 0).Hours.ToString & " hours"
+                                                    If ActivityTemplate.LeadMinutes >= 60 AndAlso ActivityTemplate.LeadMinutes Mod 60 = 0 Then
+                                                        CType(cControl, ComboBox).Text = (ActivityTemplate.LeadMinutes \ 60).ToString & " hours"
                                                     Else
                                                         CType(cControl, ComboBox).Text = ActivityTemplate.LeadMinutes.ToString & " minutes"
                                                     End If
@@ -560,11 +560,11 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
 
                                         Try
                                             If CType(cControl, ComboBox).SelectedItem Is Nothing Then
-                                                If New TimeSpan(0, Activity.LeadMinutes, 0).Days > 0 Then
+                                                If New TimeSpan(0, Activity.LeadMinutes, 0).Days > 0 AndAlso Activity.LeadMinutes Mod 1440 = 0 Then
                                                     CType(cControl, ComboBox).Text = New TimeSpan(0, Activity.LeadMinutes, 0).Days.ToString & " days"
                                                 Else
-                                                    If New TimeSpan(0, Activity.LeadMinutes, 0).Hours > 0 Then
-                                                        CType(cControl, ComboBox).Text = New TimeSpan(0, Activity.LeadMinutes, 0).Hours.ToString & " hours"
+                                                    If Activity.LeadMinutes >= 60 AndAlso Activity.LeadMinutes Mod 60 = 0 Then
+                                                        CType(cControl, ComboBox).Text = (Activity.LeadMinutes \ 60).ToString & " hours"
                                                     Else
                                                         CType(cControl, ComboBox).Text = Activity.LeadMinutes.ToString & " minutes"
                                                     End If

@@ -220,8 +220,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                             Case "Alarm".ToUpper
 
                                 Dim cAlarm As DropDownListGallanex = CType(cControl, DropDownListGallanex)
-                                ' Errors here are swallowed so a bad alarm entry does not stop the
-                                ' remaining controls from being saved.
+                                ' Errors here are logged and turn the alarm off, so a bad alarm entry
+                                ' does not stop the remaining controls from being saved.
                                 Try
                                     ' Index 0 is the no-alarm entry. Any other choice turns the
                                     ' alarm on and sets a lead time.
@@ -265,6 +265,12 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                         End If
                                     End If
                                 Catch ex As Exception
+                                    LogError.Write(ex, "SAVE:Alarm")
+                                    If Me.Activity Is Nothing Then
+                                        ActivityTemplate.IsAlarmed = False
+                                    Else
+                                        Activity.IsAlarmed = False
+                                    End If
                                 End Try
 
                             Case "BannerColor".ToUpper
@@ -330,10 +336,11 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
                                         End If
                                     End If
                                 Else
-                                    ' When the picked file does not exist, the activity's current
+                                    ' When the picked file does not exist and the text is not the
+                                    ' name the picker was loaded with, the activity's current
                                     ' attachment is marked for removal. A template keeps its
                                     ' attachment.
-                                    If Not Me.Activity Is Nothing Then
+                                    If Not Me.Activity Is Nothing AndAlso (Activity.Attachment Is Nothing OrElse selectedfile <> Activity.Attachment.DisplayName) Then
                                         Activity.AttachmentToRemove = Activity.Attachment
                                     End If
                                 End If
@@ -507,6 +514,8 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
             Catch ex3 As Exception
                 Call LogError.Write(ex3, "ToolKitDesigner")
 
+            Finally
+                newForm.Dispose()
             End Try
 
             ' Reached whether the designer closed normally or failed, so this form always closes

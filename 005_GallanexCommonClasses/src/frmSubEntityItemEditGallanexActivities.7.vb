@@ -131,12 +131,13 @@ Partial Public Class frmSubEntityItemEditGallanexActivities
     Private Sub btnDelete_Click(sender As System.Object, e As System.EventArgs) Handles usrPanelNavBar.btnDeleteClick
         Try
             If MessageBox.Show("Are you sure you want to delete?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                ' Current is read after Remove, so from here on it is whichever record the binding
-                ' source now points to, not the deleted one. That record is what
-                ' CustomSubEntityDelete receives as sender and in its event args.
+                ' The deleted record is kept before Remove, so CustomSubEntityDelete receives it as
+                ' sender and in its event args. After Remove, Current is whichever record the
+                ' binding source now points to.
+                Dim oDeleted As Object = EntityBindingSource.Current
                 EntityBindingSource.Remove(EntityBindingSource.Current)
-                Dim oEventArgs As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-                RaiseEvent CustomSubEntityDelete(EntityBindingSource.Current, oEventArgs)
+                Dim oEventArgs As New CustomEntityItemEventArgs(oDeleted, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityDelete(oDeleted, oEventArgs)
                 If EntityBindingSource.Current IsNot Nothing Then
                     EntityBindingSource.Current.Update()
                     UpdateNavBar()

@@ -433,13 +433,17 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 Me.BackColor = Color.White
                 Application.DoEvents()
 
-                PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-                ' Hidden controls and the background colour are restored after printing.
-                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                Try
+                    PrintForm1.Print(Me, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+                Finally
+                    ' Hidden controls and the background colour are restored after printing, also
+                    ' when it fails.
+                    If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
 
-                usrPanelNavBar.Visible = True
+                    usrPanelNavBar.Visible = True
 
-                Me.BackColor = oldBackground
+                    Me.BackColor = oldBackground
+                End Try
 
             End If
 

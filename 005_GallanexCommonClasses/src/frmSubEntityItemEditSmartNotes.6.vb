@@ -420,14 +420,13 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                             If fd2 IsNot Nothing Then
                                                 ' For the field that was just edited, the value
                                                 ' comes from the sending control instead of the
-                                                ' record. An empty text becomes "0". A null value
-                                                ' becomes "", so the token is replaced by nothing.
+                                                ' record. An empty text or a null value becomes "0".
                                                 If FieldAlias.ToUpper = fd2.Alias.ToUpper Then
                                                     If sender.value IsNot Nothing Then
                                                         FieldName = sender.value.ToString
                                                         If FieldName = String.Empty Then FieldName = "0"
                                                     Else
-                                                        FieldName = ""
+                                                        FieldName = "0"
                                                     End If
                                                 Else
                                                     If IsParent = True Then

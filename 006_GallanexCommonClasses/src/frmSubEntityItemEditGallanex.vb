@@ -492,6 +492,9 @@ Public Class frmSubEntityItemEditGallanex
             ' HostApplication and HostFramework.
             If Me.CurrentLayoutFileExists(CurrentLayoutFileName) Then
                 Me.CurrentLayoutFileName = CurrentLayoutFileName
+            Else
+                ' Kept, so that PopulateControls names the missing file.
+                Me.CurrentLayoutFileName = If(CurrentLayoutFileName, String.Empty)
             End If
             If EntityBindingSource IsNot Nothing Then
                 errorProvider1.DataSource = EntityBindingSource.DataSource
@@ -646,9 +649,9 @@ Public Class frmSubEntityItemEditGallanex
             Show()
         Catch ef As FormatException
             If MessageBox.Show(ef.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                ' Only direct children lose their bindings; bindings on nested controls stay.
+                ' The children and the controls nested in them lose their bindings.
                 For Each cControl As Control In Me.Controls
-                    cControl.DataBindings.Clear()
+                    ClearBindings(cControl)
                 Next
                 Try
                     Show()
@@ -711,7 +714,7 @@ Public Class frmSubEntityItemEditGallanex
         Catch ef As FormatException
             If MessageBox.Show(ef.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 For Each cControl As Control In Me.Controls
-                    cControl.DataBindings.Clear()
+                    ClearBindings(cControl)
                 Next
                 Try
                     ShowDialog()
@@ -768,7 +771,7 @@ Public Class frmSubEntityItemEditGallanex
         Catch ef As FormatException
             If MessageBox.Show(ef.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 For Each cControl As Control In Me.Controls
-                    cControl.DataBindings.Clear()
+                    ClearBindings(cControl)
                 Next
                 Try
                     ShowDialog()
@@ -836,7 +839,7 @@ Public Class frmSubEntityItemEditGallanex
         Catch ef As FormatException
             If MessageBox.Show(ef.Message & vbCr & vbCr & "You can make changes in the designer to correct this issue." & vbCr & vbCr & "Load the form without data?", "Impact Suite", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 For Each cControl As Control In Me.Controls
-                    cControl.DataBindings.Clear()
+                    ClearBindings(cControl)
                 Next
                 Try
                     ShowDialog()
@@ -1188,6 +1191,13 @@ Public Class frmSubEntityItemEditGallanex
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try
+    End Sub
+
+    Private Sub ClearBindings(ByVal cControl As Control)
+        cControl.DataBindings.Clear()
+        For Each oControl As Control In cControl.Controls
+            ClearBindings(oControl)
+        Next
     End Sub
 
     Private Sub UnBindControl(ByVal cControl As Control)
@@ -1772,11 +1782,10 @@ Public Class frmSubEntityItemEditGallanex
                     End If
                 Next
                 UpdateNavBar()
+                ' Raised only when the save succeeded and the new record was added.
+                Dim ea2 As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, ea2)
             End If
-            ' This event is raised even when the save failed and nothing was added. In that case
-            ' it carries the unchanged current record.
-            Dim ea2 As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, ea2)
         Catch ex As Exception
             LogError.Write(ex, "btnNew_Click")
         End Try

@@ -1749,10 +1749,10 @@ Public Class frmSubEntityItemEditGallanex
                     End If
                 Next
                 Me.UpdateNavBar()
+                ' Raised only when the save above succeeded and the new record was added.
+                Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
+                RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, args)
             End If
-            ' Raised even when the save above failed. Current is then still the previous record.
-            Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
-            RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, args)
         Catch ex As Exception
             LogError.Write(ex, "btnNew_Click")
         End Try

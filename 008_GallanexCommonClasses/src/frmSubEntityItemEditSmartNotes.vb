@@ -1394,11 +1394,13 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                 ' Lets the form repaint with toolbars hidden and a white background before
                 ' PrintForm copies the client area. Both are restored afterwards.
                 Application.DoEvents()
-                Me.PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
-
-                If Not usrDesignerToolbar Is Nothing Then usrDesignerToolbar.Visible = True
-                Me.usrPanelNavBar.Visible = True
-                Me.BackColor = sBackColor
+                Try
+                    Me.PrintForm1.Print(Me, PowerPacks.Printing.PrintForm.PrintOption.ClientAreaOnly)
+                Finally
+                    If Not usrDesignerToolbar Is Nothing Then usrDesignerToolbar.Visible = True
+                    Me.usrPanelNavBar.Visible = True
+                    Me.BackColor = sBackColor
+                End Try
 
             End If
 
@@ -1876,14 +1878,13 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                                                 ' The field that triggered validation is read from
                                                 ' the sender's Value property, resolved at run time,
                                                 ' instead of from the record, and StripNonNumeric is
-                                                ' not applied. An empty value becomes "0". A Nothing
-                                                ' value puts an empty string into the expression.
+                                                ' not applied. An empty or Nothing value becomes "0".
                                                 If strValue.ToUpper = FieldDescriptorL.Alias.ToUpper Then
                                                     If sender.value Is Nothing = False Then
                                                         Results = sender.value.ToString
                                                         If Results = String.Empty Then Results = "0"
                                                     Else
-                                                        Results = ""
+                                                        Results = "0"
                                                     End If
                                                 Else
                                                     If Local Then
