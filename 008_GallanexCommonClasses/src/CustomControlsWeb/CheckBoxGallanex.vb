@@ -17,7 +17,7 @@ Public Class CheckBoxGallanex
         <System.ComponentModel.Browsable(False)> _
                 Public Property [Size]() As String
             Get
-                Return Me.Style.Item("Height") + ", " + Me.Style.Item("Width")
+                Return Replace(Me.Style.Item("Width"), "px", "") + ", " + Replace(Me.Style.Item("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 ' Same "width, height" parsing as the calendar controls: "140, 20" gives Width
@@ -42,7 +42,7 @@ Public Class CheckBoxGallanex
         <System.ComponentModel.Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Me.Style.Item("Font")
+                Return CStr(Me.ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim font1 As System.Drawing.Font
@@ -71,6 +71,8 @@ Public Class CheckBoxGallanex
                 If font1.Strikeout Then
                     Me.Style.Item("text-decoration") = "line-through"
                 End If
+                Me.ViewState("Font") = value
+                font1.Dispose()
             End Set
         End Property
 

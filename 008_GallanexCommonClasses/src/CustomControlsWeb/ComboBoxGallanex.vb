@@ -11,7 +11,7 @@ Imports System.Web.UI
 Namespace CustomControlsWeb
 ''' <summary>
 ''' Shows the Windows Forms combo box icon in the designer toolbox. At run time the control renders
-''' through DropDownList. Apart from Text and Style, its settings live in plain fields rather than
+''' through DropDownList. Apart from Text, Style and Font, its settings live in plain fields rather than
 ''' view state, so a page must set them again on each request.
 ''' </summary>
 <System.Drawing.ToolboxBitmap(GetType(System.Windows.Forms.ComboBox))> _
@@ -53,12 +53,12 @@ Public Class ComboBoxGallanex
     ''' <summary>
     ''' The setter expects "width, height" in pixels with no unit. For example, "200, 21" gives
     ''' Width 200px and Height 21px. Without a comma, IndexOf returns -1 and Substring(0, -1)
-    ''' throws. The getter returns the stored CSS values, units included, height first.
+    ''' throws. The getter returns width first, without units, in the form the setter takes.
     ''' </summary>
     <Browsable(False)> _
     Public Property Size() As String
         Get
-            Return Style("Height") & ", " & Style("Width")
+            Return Replace(Style("Width"), "px", "") & ", " & Replace(Style("Height"), "px", "")
         End Get
         Set(ByVal value As String)
             ' Text after the first comma is the height. Trim drops the space that follows the
@@ -87,7 +87,7 @@ Public Class ComboBoxGallanex
     <Browsable(False)> _
     Public Property Font() As String
         Get
-            Return Style("Font")
+            Return CStr(ViewState("Font"))
         End Get
         Set(ByVal value As String)
             Dim oFont As Font
@@ -108,6 +108,8 @@ Public Class ComboBoxGallanex
             ' This runs after the underline line, so a font with both flags ends up with
             ' line-through only.
             If oFont.Strikeout Then Style("text-decoration") = "line-through"
+            ViewState("Font") = value
+            oFont.Dispose()
         End Set
     End Property
     ''' <summary>
@@ -201,7 +203,9 @@ Public Class ComboBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal value As BindingSource)
+            If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf Me.EntityChanged
             _EntityBindingSource = value
+            If Not value Is Nothing Then AddHandler value.CurrentItemChanged, AddressOf Me.EntityChanged
         End Set
     End Property
     ''' <summary>

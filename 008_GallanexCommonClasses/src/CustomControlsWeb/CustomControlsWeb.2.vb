@@ -365,7 +365,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                Return Replace(Style.Item("Width"), "px", "") & ", " & Replace(Style.Item("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
@@ -409,9 +409,8 @@ Namespace CustomControlsWeb
                 Dim fontConverter As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 Dim fEntity As System.Drawing.Font = CType(fontConverter.ConvertFromString(Nothing, Globalization.CultureInfo.CurrentUICulture, Value), System.Drawing.Font)
                 Me.Style.Item("font-family") = fEntity.Name
-                ' The size is written with the current culture, so a comma-decimal culture gives
-                ' "8,25pt" for 8.25.
-                Me.Style.Item("font-size") = fEntity.Size.ToString & "pt"
+                ' The size is written with the invariant culture, so 8.25 always gives "8.25pt".
+                Me.Style.Item("font-size") = fEntity.Size.ToString(Globalization.CultureInfo.InvariantCulture) & "pt"
                 ' Style entries are only ever added. A later font without bold or italic leaves
                 ' the earlier font-weight and font-style in place.
                 If fEntity.Bold Then Me.Style.Item("font-weight") = "700"
@@ -420,6 +419,7 @@ Namespace CustomControlsWeb
                 ' When a font has both underline and strikeout, line-through wins because it is
                 ' written last.
                 If fEntity.Strikeout Then Me.Style.Item("text-decoration") = "line-through"
+                fEntity.Dispose()
             End Set
         End Property
         ''' <summary>
@@ -435,8 +435,8 @@ Namespace CustomControlsWeb
         End Property
 
         ''' <summary>
-        ''' Shadows hides the base Label ToolTip. Text set through this type lives in _tooltip, and
-        ''' the base property is not touched.
+        ''' Shadows hides the base Label ToolTip. Text set through this type lives in _tooltip and
+        ''' is also passed to the base property, so it is rendered.
         ''' </summary>
         <Browsable(True), Category("ACT!")> _
         Public Shadows Property Tooltip() As String
@@ -445,6 +445,7 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal value As String)
                 _tooltip = value
+                MyBase.ToolTip = value
             End Set
         End Property
         <Browsable(False)> _
@@ -709,7 +710,10 @@ Namespace CustomControlsWeb
                     End If
                     Exit Sub
                 End If
-                If Not Me.DesignMode AndAlso Not EntityBindingSource Is Nothing Then AddHandler EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                If Not Me.DesignMode AndAlso Not EntityBindingSource Is Nothing Then
+                    RemoveHandler EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                    AddHandler EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 ' No manager and no field means there is nothing to show, so the call does
                 ' nothing. A field set without a manager throws, and the Catch below logs it.
                 If EntityManager Is Nothing Then
@@ -752,7 +756,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Style.Item("Height") & ", " & Style.Item("Width")
+                Return Replace(Style.Item("Width"), "px", "") & ", " & Replace(Style.Item("Height"), "px", "")
             End Get
             Set(ByVal Value As String)
                 Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"

@@ -1077,12 +1077,13 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Shadows Property Size() As String
             Get
-                Return MyBase.Style.Item("Height") & ", " & MyBase.Style.Item("Width")
+                Return MyBase.Style.Item("Width") & ", " & MyBase.Style.Item("Height")
             End Get
             Set(ByVal Value As String)
-                ' Same "width, height" format as the other controls. A comma is required.
-                MyBase.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                MyBase.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                ' Same "width, height" format as the other controls, with or without px. A comma
+                ' is required.
+                MyBase.Style.Item("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                MyBase.Style.Item("Width") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
         <Browsable(False)> _
@@ -1091,9 +1092,10 @@ Namespace CustomControlsWeb
                 Return MyBase.Style.Item("Left") & ", " & MyBase.Style.Item("Top")
             End Get
             Set(ByVal Value As String)
-                ' Same "left, top" format as the other controls. A comma is required.
-                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                ' Same "left, top" format as the other controls, with or without px. A comma is
+                ' required.
+                MyBase.Style.Item("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                MyBase.Style.Item("Left") = Value.Substring(0, Value.IndexOf(",")).Trim.Replace("px", "") & "px"
             End Set
         End Property
 

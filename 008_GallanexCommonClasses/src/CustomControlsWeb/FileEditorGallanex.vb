@@ -509,14 +509,15 @@ Namespace CustomControlsWeb
         Public Property Size() As String
 
             Get
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                Return Me.Style("Width") & ", " & Me.Style("Height")
             End Get
             Set(ByVal Value As String)
 
-                ' Value is "width, height": "300, 80" gives Width "300px" and Height "80px". It
-                ' needs a comma, or the Width line throws after Height has already changed.
-                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim() + "px"
-                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                ' Value is "width, height": "300, 80" or "300px, 80px" gives Width "300px" and
+                ' Height "80px". It needs a comma, or the Width line throws after Height has
+                ' already changed.
+                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim().Replace("px", "") + "px"
+                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") + "px"
             End Set
         End Property
         <Browsable(False)> _
@@ -526,9 +527,9 @@ Namespace CustomControlsWeb
                 Return Me.Style("Left") & ", " & Me.Style("Top")
             End Get
             Set(ByVal Value As String)
-                ' Value is "left, top": "10, 20" gives Left "10px" and Top "20px".
-                Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim() + "px"
-                Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                ' Value is "left, top": "10, 20" or "10px, 20px" gives Left "10px" and Top "20px".
+                Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim().Replace("px", "") + "px"
+                Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") + "px"
             End Set
         End Property
 
@@ -536,30 +537,38 @@ Namespace CustomControlsWeb
         Public Property Font() As String
 
             Get
-                Return Me.Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal FontSpec As String)
                 Dim fontConv As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 ' Parsed with the current UI culture, as in PictureBoxGallanex.Font.
                 Dim DrawingFont As System.Drawing.Font = DirectCast(fontConv.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, FontSpec), System.Drawing.Font)
+                ViewState("Font") = FontSpec
                 Me.Style("font-family") = DrawingFont.Name
-                Me.Style("font-size") = DrawingFont.Size.ToString() + "pt"
-                ' Styles are only ever added, so a later plain font does not undo bold, italic or
-                ' decoration.
+                Me.Style("font-size") = DrawingFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
+                ' Entries the new font lacks are removed, so a later plain font undoes bold,
+                ' italic and decoration.
                 If DrawingFont.Bold = True Then
                     Me.Style("font-weight") = "700"
+                Else
+                    Me.Style.Remove("font-weight")
                 End If
 
                 If (DrawingFont.Italic = True) Then
                     Me.Style("font-style") = "italic"
+                Else
+                    Me.Style.Remove("font-style")
                 End If
                 If (DrawingFont.Underline = True) Then
                     Me.Style("text-decoration") = "underline"
+                Else
+                    Me.Style.Remove("text-decoration")
                 End If
-                ' Strikeout overwrites underline, because both use text-decoration.
+                ' A font with both underline and strikeout keeps both in text-decoration.
                 If (DrawingFont.Strikeout = True) Then
-                    Me.Style("text-decoration") = "line-through"
+                    Me.Style("text-decoration") = If(DrawingFont.Underline, "underline line-through", "line-through")
                 End If
+                DrawingFont.Dispose()
             End Set
         End Property
 
@@ -605,6 +614,7 @@ Namespace CustomControlsWeb
         Public Property TextRTF() As String
 
             Get
+                Return Me.Rtf
             End Get
 
             Set(ByVal Value As String)
@@ -613,6 +623,7 @@ Namespace CustomControlsWeb
                     Me.RichTextBox1.Text = String.Empty
                 ElseIf Value.Length >= 5 Then
                     If Value.StartsWith("{\rtf") Then
+                        Me.Rtf = Value
                     Else
                         ' Text without the RTF header is shown literally, markup characters
                         ' included.
@@ -779,6 +790,7 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As Windows.Forms.BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Remove-then-add keeps a single subscription when the same source is assigned

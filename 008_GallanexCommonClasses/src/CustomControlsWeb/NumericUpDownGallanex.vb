@@ -38,13 +38,14 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                Return Me.Style("Width") & ", " & Me.Style("Height")
             End Get
             Set(ByVal Value As String)
                 ' Width is the text before the first comma and height is the trimmed text after
-                ' it. "120, 20" gives Width 120px and Height 20px. A value with no comma throws.
-                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                ' it. "120, 20" or "120px, 20px" gives Width 120px and Height 20px. A value with no
+                ' comma throws.
+                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -55,15 +56,16 @@ Namespace CustomControlsWeb
             End Get
             Set(ByVal Value As String)
                 ' "10, 30" gives Left 10px and Top 30px. A value with no comma throws.
-                Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")) & "px"
+                Me.Style("Top") = Value.Substring(Value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Left") = Value.Substring(0, Value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
+        Private _Font As String
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Me.Style("Font")
+                Return _Font
             End Get
             Set(ByVal Value As String)
                 Dim objFont As System.Drawing.Font
@@ -74,17 +76,19 @@ Namespace CustomControlsWeb
                 ' Parsing follows the current UI culture, so separators in the string must match
                 ' that culture.
                 objFont = objTypeConverter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value)
+                _Font = Value
 
                 Me.Style("font-family") = objFont.Name
-                Me.Style("font-size") = objFont.Size.ToString & "pt"
-                ' Style entries are only ever added, so a later plain font keeps the weight or
+                Me.Style("font-size") = objFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                ' Entries the font lacks are removed, so a later plain font drops the weight or
                 ' style set earlier.
-                If (objFont.Bold) Then Me.Style("font-weight") = "700"
-                If (objFont.Italic) Then Me.Style("font-style") = "italic"
-                If (objFont.Underline) Then Me.Style("text-decoration") = "underline"
-                ' Underline and strikeout share text-decoration, so a font with both ends up only
-                ' struck through.
-                If (objFont.Strikeout) Then Me.Style("text-decoration") = "line-through"
+                If (objFont.Bold) Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+                If (objFont.Italic) Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+                If (objFont.Underline) Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
+                ' Underline and strikeout share text-decoration, so a font with both gets both
+                ' values.
+                If (objFont.Strikeout) Then Me.Style("text-decoration") = If(objFont.Underline, "underline line-through", "line-through")
+                objFont.Dispose()
             End Set
         End Property
 

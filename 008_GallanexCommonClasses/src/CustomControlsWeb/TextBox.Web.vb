@@ -212,11 +212,11 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                Return Me.Style("Width") & ", " & Me.Style("Height")
             End Get
             Set(ByVal value As String)
-                Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -226,26 +226,28 @@ Namespace CustomControlsWeb
                 Return Me.Style("Left") & ", " & Me.Style("Top")
             End Get
             Set(ByVal value As String)
-                Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Me.Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fnt As System.Drawing.Font
                 Dim converter As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 fnt = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+                ViewState("Font") = value
                 Me.Style("font-family") = fnt.Name
-                Me.Style("font-size") = fnt.Size.ToString & "pt"
-                If fnt.Bold Then Me.Style("font-weight") = "700"
-                If fnt.Italic Then Me.Style("font-style") = "italic"
-                If fnt.Underline Then Me.Style("text-decoration") = "underline"
-                If fnt.Strikeout Then Me.Style("text-decoration") = "line-through"
+                Me.Style("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                If fnt.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+                If fnt.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+                If fnt.Underline Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
+                If fnt.Strikeout Then Me.Style("text-decoration") = If(fnt.Underline, "underline line-through", "line-through")
+                fnt.Dispose()
             End Set
         End Property
 
@@ -337,6 +339,7 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If _EntityBindingSource IsNot Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
 

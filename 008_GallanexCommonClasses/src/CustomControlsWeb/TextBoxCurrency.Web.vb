@@ -65,16 +65,16 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                ' Returns height first, then width, each with the unit already stored, for example
-                ' "20px, 100px".
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                ' Returns width first, then height, each with the unit already stored, for example
+                ' "100px, 20px".
+                Return Me.Style("Width") & ", " & Me.Style("Height")
             End Get
             Set(ByVal value As String)
-                ' Input is "width, height" as plain numbers: "100, 20" gives Width "100px" and
+                ' Input is "width, height", with or without px: "100, 20" gives Width "100px" and
                 ' Height "20px". With no comma, IndexOf gives -1, so Height takes the whole string
                 ' and Substring(0, -1) throws.
-                Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Width") = value.Substring(0, value.IndexOf(",")) & "px"
+                Me.Style("Height") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Width") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
@@ -87,17 +87,17 @@ Namespace CustomControlsWeb
             Set(ByVal value As String)
                 ' Input is "left, top": "10, 40" gives Left "10px" and Top "40px". A missing comma
                 ' throws as in Size.
-                Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim & "px"
-                Me.Style("Left") = value.Substring(0, value.IndexOf(",")) & "px"
+                Me.Style("Top") = value.Substring(value.IndexOf(",") + 1).Trim.Replace("px", "") & "px"
+                Me.Style("Left") = value.Substring(0, value.IndexOf(",")).Replace("px", "") & "px"
             End Set
         End Property
 
+        Private _Font As String
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                ' The setter writes only the separate font-family, font-size and related keys, not
-                ' this "Font" key.
-                Return Me.Style("Font")
+                ' The text last set, as the setter took it.
+                Return _Font
             End Get
             Set(ByVal value As String)
                 Dim fnt As System.Drawing.Font
@@ -105,16 +105,17 @@ Namespace CustomControlsWeb
                 ' culture, so "Arial, 9pt" gives font-family Arial and font-size 9pt.
                 Dim converter As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 fnt = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
+                _Font = value
                 Me.Style("font-family") = fnt.Name
-                Me.Style("font-size") = fnt.Size.ToString & "pt"
-                ' Flags only add styles; nothing here removes a weight, style or decoration left
-                ' by an earlier value.
-                If fnt.Bold Then Me.Style("font-weight") = "700"
-                If fnt.Italic Then Me.Style("font-style") = "italic"
-                If fnt.Underline Then Me.Style("text-decoration") = "underline"
+                Me.Style("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
+                ' A weight, style or decoration the font lacks is removed.
+                If fnt.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+                If fnt.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+                If fnt.Underline Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
                 ' Strikeout writes the same key as Underline after it, so a font with both keeps
-                ' only line-through.
-                If fnt.Strikeout Then Me.Style("text-decoration") = "line-through"
+                ' both values.
+                If fnt.Strikeout Then Me.Style("text-decoration") = If(fnt.Underline, "underline line-through", "line-through")
+                fnt.Dispose()
             End Set
         End Property
 
