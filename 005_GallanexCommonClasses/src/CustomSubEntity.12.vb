@@ -393,11 +393,6 @@ Partial Public Class CustomSubEntity
 
                 Next
 
-                ' Unless the original list has exactly one contact, a trailing " ; " is added.
-                ' This also happens for an empty list and when filtering left fewer names. For
-                ' example, two contacts give "A ; B ; ".
-                If Not cContactList.Count = 1 Then sListText = sListText + " ; "
-
                 Return sListText
 
             End If
@@ -462,7 +457,7 @@ Partial Public Class CustomSubEntity
                     'Choose teh Direction based on your choce in the
                     'options FORM
                     Dim cSortDirection As ListSortDirection
-                    If sContactsDisplayType = "Contacts First Then Users" Then 'False True = Asending
+                    If sContactsDisplayType.ToString.ToUpper = "Contacts First Then Users".ToString.ToUpper Then 'False True = Asending
                         cSortDirection = ListSortDirection.Ascending
                     Else
                         cSortDirection = ListSortDirection.Descending

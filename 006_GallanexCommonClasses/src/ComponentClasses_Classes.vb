@@ -392,12 +392,13 @@ Public Class Users
 	Public Shared Function GetUsers(ByVal HostFramework As Act.Framework.ActFramework, ByVal cContactList As Act.Framework.Contacts.ContactList, ByVal sEntityName As String) As Act.Framework.Contacts.ContactList
 		Try
 			' Create a dialog box to select users
-			Dim frmSGC As New frmSelectGroupCompany(HostFramework, sEntityName)
-			frmSGC.SelectedUsers = cContactList
-			frmSGC.SelectedEntityType = frmSelectGroupCompany.EntityType.Users
+			Using frmSGC As New frmSelectGroupCompany(HostFramework, sEntityName)
+				frmSGC.SelectedUsers = cContactList
+				frmSGC.SelectedEntityType = frmSelectGroupCompany.EntityType.Users
 
-			' Display a modal dialog.
-			If frmSGC.ShowDialog = Windows.Forms.DialogResult.OK Then Return frmSGC.SelectedUsers
+				' Display a modal dialog.
+				If frmSGC.ShowDialog = Windows.Forms.DialogResult.OK Then Return frmSGC.SelectedUsers
+			End Using
 
 		Catch ex As Exception
 			Throw ex

@@ -296,13 +296,6 @@ Partial Public Class CustomSubEntity
                     End If
                 Next
 
-                ' The count is taken from the list passed in, not from the entries shown. A single
-                ' contact gets no trailing separator, while any other count ends with " ; ", even
-                ' when contacts were filtered out.
-                If cContactList.Count = 1 Then
-                Else
-                    sReturnText = sReturnText + " ; "
-                End If
                 Return sReturnText
 
             End If
@@ -336,9 +329,9 @@ Partial Public Class CustomSubEntity
 
                     Dim oSortCriteria1 As Act.Shared.Collections.SortCriteria()
                     Dim x As System.ComponentModel.ListSortDirection = System.ComponentModel.ListSortDirection.Ascending
-                    ' Only "Contacts First Then Users" sorts ISUSER ascending. Any other value
-                    ' reaching this point sorts it descending.
-                    If sContactsDisplayType = "Contacts First Then Users" Then
+                    ' Only "Contacts First Then Users", in any case, sorts ISUSER ascending. Any other
+                    ' value reaching this point sorts it descending.
+                    If sContactsDisplayType.ToString.ToUpper = "Contacts First Then Users".ToString.ToUpper Then
                         x = System.ComponentModel.ListSortDirection.Ascending
                     Else
                         x = System.ComponentModel.ListSortDirection.Descending

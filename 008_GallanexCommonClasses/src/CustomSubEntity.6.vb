@@ -323,9 +323,9 @@ Partial Public Class CustomSubEntity
             ' first linked contact, company, group or opportunity; run earlier, it would
             ' resolve against whatever links the item already had.
             For Each fieldDesc In entitymanager.GetCustomEntityFieldDescriptors
-                ' Any failure for one field is swallowed, including an empty link list where
-                ' the (0) index throws or a field name that cannot be resolved. That field
-                ' keeps its placeholder text and the loop moves on to the next field.
+                ' Any failure for one field is logged, including an empty link list where
+                ' the (0) index throws. A placeholder left in that field is cleared and the
+                ' loop moves on to the next field.
                 Try
                     ' The field's current value doubles as a placeholder, such as
                     ' "<TBL_CONTACT.City>", which is replaced by the named field of the first
@@ -395,7 +395,14 @@ Partial Public Class CustomSubEntity
 
                     End If
                 Catch ex As Exception
-
+                    LogError.Write(ex, "SubEntityItemAddDefaultValues")
+                    Try
+                        Dim oTokenValue As Object = fieldDesc.GetValue(SubEntityItem)
+                        If Not oTokenValue Is Nothing AndAlso oTokenValue.ToString.StartsWith("<TBL_") Then
+                            fieldDesc.SetValue(SubEntityItem, String.Empty)
+                        End If
+                    Catch
+                    End Try
                 End Try
             Next
             ' Raised only after links, parent fields and placeholders are resolved, so
