@@ -43,12 +43,13 @@ Partial Public Class Preferences_Impact
     End Property
 
     Public Sub New(ByVal sPreferenceFolder As String, ByVal sPreferenceFolderShared As String)
-        ' One handler covers the whole constructor. An exception in the folder moves or the
-        ' colour parsing is logged, and every later step is skipped. If it happens before the
-        ' config load, oDataSetConfig has no tables, and GetValue logs and returns Nothing.
+        ' One handler covers the whole constructor. An exception in the folder moves is
+        ' logged and loading continues. An exception in the colour parsing is logged, and
+        ' every later step is skipped.
         Try
             PreferenceFolder = sPreferenceFolder
 
+            Try
             ' ----------------------------------------------------------------------------------------------------
             ' Code added to set the new Shared Prefrences information.
             ' ----------------------------------------------------------------------------------------------------
@@ -102,6 +103,10 @@ Partial Public Class Preferences_Impact
                 End If
             End If
 
+
+            Catch ex As Exception
+                LogError.Write(ex, "PreferencesDataSet:New")
+            End Try
 
             ' A missing file marks the first run and gets the defaults. The three-argument
             ' constructor checks this flag after this constructor returns.
@@ -388,8 +393,8 @@ Partial Public Class Preferences_Impact
 
     ''' <summary>
     ''' Loads the per-database CustomViews file, creating it when missing. It then syncs the
-    ''' file with the CRM's custom sub-entities, which also saves it. On any error it returns a
-    ''' new empty dataset and overwrites the file with it.
+    ''' file with the CRM's custom sub-entities, which also saves it. On any error it logs the
+    ''' error and returns a new empty dataset, leaving the file as it is.
     ''' </summary>
     Public Function GetSubEntitiesDataSet(ByVal HostFramework As ActFramework) As DataSet
         Try
@@ -413,7 +418,8 @@ Partial Public Class Preferences_Impact
             End If
             Return dsCustomViews
         Catch ex As Exception
-            Return CreateSubEntitiesDataset(CustomViewFileName)
+            LogError.Write(ex, "GetSubEntitiesDataSet")
+            Return CreateSubEntitiesDataset(Nothing)
         End Try
     End Function
 
@@ -430,7 +436,7 @@ Partial Public Class Preferences_Impact
 
     ''' <summary>
     ''' Writes an empty CustomViews table with this column set, overwriting FileNameandPath. If
-    ''' the write fails, the in-memory dataset is still returned.
+    ''' the write fails, or FileNameandPath is Nothing, the in-memory dataset is still returned.
     ''' </summary>
     Public Function CreateSubEntitiesDataset(ByVal FileNameandPath As String) As DataSet
         Dim ds As New DataSet
@@ -454,7 +460,7 @@ Partial Public Class Preferences_Impact
             table.Columns.Add("CalendarDescription", Type.GetType("System.String"))
 
             ds.Tables.Add(table)
-            ds.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
+            If FileNameandPath IsNot Nothing Then ds.WriteXml(FileNameandPath, XmlWriteMode.WriteSchema)
             Return ds
         Catch ex As Exception
             Return ds
@@ -472,7 +478,8 @@ Partial Public Class Preferences_Impact
             If ds Is Nothing Then Exit Try
             If ds.Tables("CustomViews") Is Nothing Then
                 MessageBox.Show("A preference file is corrupted and will be recreated : " & CustomViewFileName, "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                ds = CreateSubEntitiesDataset(CustomViewFileName)
+                ' ds is passed ByVal, so the recreated table is added to the caller's dataset.
+                ds.Tables.Add(CreateSubEntitiesDataset(CustomViewFileName).Tables("CustomViews").Copy())
             End If
 
             ' Without a logon, nothing is synced or saved.

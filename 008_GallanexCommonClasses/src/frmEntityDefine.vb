@@ -306,13 +306,13 @@ Public Class frmEntityDefine
             If i1 < 0 And uicboCustomTables.Items.Count > 0 Then
                 AddHandler uicboCustomTables.SelectedIndexChanged, AddressOf uicboCustomTables_SelectedIndexChanged
                 uicboCustomTables.SelectedIndex = 0
-                EntityDescriptor = DirectCast(uicboCustomTables.SelectedItem, CustomEntities.CustomEntityDescriptor)
+                EntityDescriptor = TryCast(uicboCustomTables.SelectedItem, CustomEntities.CustomEntityDescriptor)
                 Dim fieldDescriptorManager As New Act.Framework.Database.FieldDescriptorManager(HostFramework)
-                dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, fieldDescriptorManager, EntityDescriptor, Not chkShowSystemFields.Checked)
+                If EntityDescriptor IsNot Nothing Then dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, fieldDescriptorManager, EntityDescriptor, Not chkShowSystemFields.Checked)
             Else
                 ' Here the index is set while the handler is still detached, so restoring the old
                 ' position raises no event.
-                uicboCustomTables.SelectedIndex = i1
+                If i1 < uicboCustomTables.Items.Count Then uicboCustomTables.SelectedIndex = i1
                 AddHandler uicboCustomTables.SelectedIndexChanged, AddressOf uicboCustomTables_SelectedIndexChanged
             End If
 
@@ -371,6 +371,7 @@ Public Class frmEntityDefine
                 Me.EntityDescriptor = CustomSubEntity.NewSubEntity(HostFramework, StringtoSave, ActualTable, getParentEntities(chklstParentEntity), True, StringParentEntity, dsStructure.Tables("Schema"))
 
                 Cursor.Current = cur
+                If Me.EntityDescriptor Is Nothing Then Return False
 
                 'Make sure the cuastom views are visible.
                 Preferences.SetValue(Preferences.CurrentDatabaseName & ".MasterSwitch.Gallanex.UI.iCustomView_" & StringtoSave, "TRUE")
@@ -918,6 +919,7 @@ Public Class frmEntityDefine
                 DesignerShell.Dispose()
 
             End If
+            cDLYFile.Dispose()
             '*********************************************
         Catch ex As Exception
             LogError.Write(ex, "EditForm")
@@ -972,6 +974,7 @@ Public Class frmEntityDefine
 
                 End If
             End If
+            cDLYFile.Dispose()
             '*********************************************
         Catch ex As Exception
             LogError.Write(ex, "EditForm")
