@@ -100,9 +100,9 @@ Namespace CustomControlsWeb
                 ViewState("Font") = value
                 Style("font-family") = fontToUse.Name
                 Style("font-size") = fontToUse.Size.ToString & "pt"
-                If fontToUse.Bold Then Style("font-weight") = "700"
-                If fontToUse.Italic Then Style("font-style") = "italic"
-                If fontToUse.Underline Then Style("text-decoration") = "underline"
+                If fontToUse.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+                If fontToUse.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+                If fontToUse.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
                 ' Underline and strikeout share text-decoration. When both are set, line-through
                 ' is written last and wins.
                 If fontToUse.Strikeout Then Style("text-decoration") = "line-through"
@@ -802,9 +802,9 @@ Namespace CustomControlsWeb
                 ViewState("Font") = value
                 Style("font-family") = fontToUse.Name
                 Style("font-size") = fontToUse.Size.ToString & "pt"
-                If fontToUse.Bold Then Style("font-weight") = "700"
-                If fontToUse.Italic Then Style("font-style") = "italic"
-                If fontToUse.Underline Then Style("text-decoration") = "underline"
+                If fontToUse.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+                If fontToUse.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+                If fontToUse.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
                 ' Underline and strikeout share text-decoration, so line-through wins when both
                 ' are set.
                 If fontToUse.Strikeout Then Style("text-decoration") = "line-through"

@@ -94,11 +94,11 @@ Namespace CustomControlsWeb
                 Me.Style.Item("font-family") = objSize.Name
                 ' For a 9-point font this gives "9pt".
                 Me.Style.Item("font-size") = objSize.Size.ToString & "pt"
-                ' Style entries are only ever set here, never cleared. Applying a regular font
-                ' after a bold one leaves font-weight at 700.
-                If objSize.Bold Then : Me.Style.Item("font-weight") = "700" : End If
-                If objSize.Italic Then : Me.Style.Item("font-style") = "italic" : End If
-                If objSize.Underline Then : Me.Style.Item("text-decoration") = "underline" : End If
+                ' Style entries the font lacks are removed here. Applying a regular font after a
+                ' bold one clears font-weight.
+                If objSize.Bold Then : Me.Style.Item("font-weight") = "700" : Else : Me.Style.Remove("font-weight") : End If
+                If objSize.Italic Then : Me.Style.Item("font-style") = "italic" : Else : Me.Style.Remove("font-style") : End If
+                If objSize.Underline Then : Me.Style.Item("text-decoration") = "underline" : Else : Me.Style.Remove("text-decoration") : End If
                 ' Underline and strikeout both write text-decoration. When a font has both, the
                 ' later line wins and only line-through is kept.
                 If objSize.Strikeout Then : Me.Style.Item("text-decoration") = "line-through" : End If
@@ -461,9 +461,9 @@ Namespace CustomControlsWeb
 
                 Me.Style.Item("font-family") = objSize.Name
                 Me.Style.Item("font-size") = objSize.Size.ToString & "pt"
-                If objSize.Bold Then : Me.Style.Item("font-weight") = "700" : End If
-                If objSize.Italic Then : Me.Style.Item("font-style") = "italic" : End If
-                If objSize.Underline Then : Me.Style.Item("text-decoration") = "underline" : End If
+                If objSize.Bold Then : Me.Style.Item("font-weight") = "700" : Else : Me.Style.Remove("font-weight") : End If
+                If objSize.Italic Then : Me.Style.Item("font-style") = "italic" : Else : Me.Style.Remove("font-style") : End If
+                If objSize.Underline Then : Me.Style.Item("text-decoration") = "underline" : Else : Me.Style.Remove("text-decoration") : End If
                 If objSize.Strikeout Then : Me.Style.Item("text-decoration") = "line-through" : End If
                 Me.ViewState("Font") = value
                 objSize.Dispose()

@@ -85,7 +85,7 @@ Public Class GroupBoxDotNetGallanex
     <System.ComponentModel.Browsable(False)> _
         Public Shadows Property Font() As String
         Get
-            Return Me.Style("Font")
+            Return CStr(Me.ViewState("Font"))
         End Get
         Set(ByVal value As String)
             Dim fontDes As System.Drawing.Font
@@ -102,6 +102,7 @@ Public Class GroupBoxDotNetGallanex
             ' Overwrites underline when both flags are set. Style keys for unset flags are
             ' removed.
             If fontDes.Strikeout Then Me.Style("text-decoration") = "line-through"
+            Me.ViewState("Font") = value
 
         End Set
     End Property

@@ -49,7 +49,7 @@ Namespace CustomControlsWeb
         <System.ComponentModel.Browsable(False)> _
         Public Property Font As String
             Get
-                Return Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(value As String)
                 Dim aFont As Drawing.Font
@@ -60,12 +60,13 @@ Namespace CustomControlsWeb
                 aFont = convert.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value)
                 Style("font-family") = aFont.Name
                 Style("font-size") = aFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
-                If aFont.Bold Then Style("font-weight") = "700"
-                If aFont.Italic Then Style("font-style") = "italic"
-                If aFont.Underline Then Style("text-decoration") = "underline"
+                If aFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+                If aFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+                If aFont.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
                 ' Underline and Strikeout both write text-decoration, so a font with both ends up
-                ' with line-through only. These style entries are only ever set and never cleared.
+                ' with line-through only. Entries for styles the font lacks are removed.
                 If aFont.Strikeout Then Style("text-decoration") = "line-through"
+                ViewState("Font") = value
                 aFont.Dispose()
             End Set
         End Property

@@ -66,7 +66,7 @@ Public Class LabelGallanex
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Me.Style("Font")
+                Return CStr(Me.ViewState("Font"))
             End Get
             Set(ByVal value As String)
                 Dim fnt As System.Drawing.Font
@@ -79,14 +79,15 @@ Public Class LabelGallanex
                 ' The size is written with the invariant culture, so this CSS value always uses a
                 ' dot as decimal separator.
                 Me.Style("font-size") = fnt.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
-                ' These lines only add styles. A font without bold, italic or an effect leaves any
-                ' earlier value for that style in place.
-                If fnt.Bold Then Me.Style("font-weight") = "700"
-                If fnt.Italic Then Me.Style("font-style") = "italic"
-                If fnt.Underline Then Me.Style("text-decoration") = "underline"
+                ' A font without bold, italic or an effect removes any earlier value for that
+                ' style.
+                If fnt.Bold Then Me.Style("font-weight") = "700" Else Me.Style.Remove("font-weight")
+                If fnt.Italic Then Me.Style("font-style") = "italic" Else Me.Style.Remove("font-style")
+                If fnt.Underline Then Me.Style("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
                 ' This runs after the underline line, so a font with both effects ends up with
                 ' only line-through.
                 If fnt.Strikeout Then Me.Style("text-decoration") = "line-through"
+                Me.ViewState("Font") = value
                 fnt.Dispose()
             End Set
         End Property

@@ -99,10 +99,10 @@ Public Class TabPageGallanex
         <System.ComponentModel.Browsable(False)> _
         Public Property Font() As String
             Get
-                Return MyBase.Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal value As String)
-
+                ViewState("Font") = value
             End Set
         End Property
 

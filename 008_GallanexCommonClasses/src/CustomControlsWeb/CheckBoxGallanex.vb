@@ -49,23 +49,29 @@ Public Class CheckBoxGallanex
                 Dim cvt As System.ComponentModel.TypeConverter
                 cvt = System.ComponentModel.TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 ' Same culture-dependent FontConverter parsing as CalendarMonthGallanex.Font.
-                ' Styles that are off are never cleared, and strikeout wins over underline.
+                ' Styles that are off are cleared, and strikeout wins over underline.
                 font1 = DirectCast(cvt.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
                 Me.Style.Item("font-family") = font1.Name
                 Me.Style.Item("font-size") = font1.Size.ToString + "pt"
                 If font1.Bold Then
                     Me.Style.Item("font-weight") = "700"
+                Else
+                    Me.Style.Remove("font-weight")
                 End If
 
                 If font1.Italic Then
 
                     Me.Style.Item("font-style") = "italic"
+                Else
+                    Me.Style.Remove("font-style")
                 End If
 
                 If font1.Underline Then
 
                     Me.Style.Item("text-decoration") = "underline"
+                Else
+                    Me.Style.Remove("text-decoration")
                 End If
 
                 If font1.Strikeout Then

@@ -100,11 +100,10 @@ Public Class ComboBoxGallanex
             ' The size is written in points, so 9.75 becomes "9.75pt". ToString uses the current
             ' culture, so a comma-decimal culture gives "9,75pt".
             Style("font-size") = oFont.Size.ToString & "pt"
-            ' Style entries are only ever added here. A later font without bold or italic leaves
-            ' an earlier weight or style in place.
-            If oFont.Bold Then Style("font-weight") = "700"
-            If oFont.Italic Then Style("font-style") = "italic"
-            If oFont.Underline Then Style("text-decoration") = "underline"
+            ' A later font without bold or italic removes an earlier weight or style.
+            If oFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
+            If oFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
+            If oFont.Underline Then Style("text-decoration") = "underline" Else Style.Remove("text-decoration")
             ' This runs after the underline line, so a font with both flags ends up with
             ' line-through only.
             If oFont.Strikeout Then Style("text-decoration") = "line-through"

@@ -401,7 +401,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Style.Item("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal Value As String)
                 ' The string is parsed with the current UI culture, so a value such as "Arial,
@@ -411,14 +411,15 @@ Namespace CustomControlsWeb
                 Me.Style.Item("font-family") = fEntity.Name
                 ' The size is written with the invariant culture, so 8.25 always gives "8.25pt".
                 Me.Style.Item("font-size") = fEntity.Size.ToString(Globalization.CultureInfo.InvariantCulture) & "pt"
-                ' Style entries are only ever added. A later font without bold or italic leaves
-                ' the earlier font-weight and font-style in place.
-                If fEntity.Bold Then Me.Style.Item("font-weight") = "700"
-                If fEntity.Italic Then Me.Style.Item("font-style") = "italic"
-                If fEntity.Underline Then Me.Style.Item("text-decoration") = "underline"
+                ' A later font without bold or italic removes the earlier font-weight and
+                ' font-style.
+                If fEntity.Bold Then Me.Style.Item("font-weight") = "700" Else Me.Style.Remove("font-weight")
+                If fEntity.Italic Then Me.Style.Item("font-style") = "italic" Else Me.Style.Remove("font-style")
+                If fEntity.Underline Then Me.Style.Item("text-decoration") = "underline" Else Me.Style.Remove("text-decoration")
                 ' When a font has both underline and strikeout, line-through wins because it is
                 ' written last.
                 If fEntity.Strikeout Then Me.Style.Item("text-decoration") = "line-through"
+                ViewState("Font") = Value
                 fEntity.Dispose()
             End Set
         End Property

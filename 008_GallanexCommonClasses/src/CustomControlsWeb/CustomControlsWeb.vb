@@ -86,9 +86,9 @@ Namespace CustomControlsWeb
                 ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
                 MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
-                If aFont.Bold Then MyBase.Style.Item("font-weight") = "700"
-                If aFont.Italic Then MyBase.Style.Item("font-style") = "italic"
-                If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline"
+                If aFont.Bold Then MyBase.Style.Item("font-weight") = "700" Else MyBase.Style.Remove("font-weight")
+                If aFont.Italic Then MyBase.Style.Item("font-style") = "italic" Else MyBase.Style.Remove("font-style")
+                If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline" Else MyBase.Style.Remove("text-decoration")
                 ' Strikeout is applied after underline, so a font with both ends up with
                 ' line-through only.
                 If aFont.Strikeout Then MyBase.Style.Item("text-decoration") = "line-through"
@@ -780,9 +780,9 @@ Namespace CustomControlsWeb
                 ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
                 MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
-                If aFont.Bold Then MyBase.Style.Item("font-weight") = "700"
-                If aFont.Italic Then MyBase.Style.Item("font-style") = "italic"
-                If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline"
+                If aFont.Bold Then MyBase.Style.Item("font-weight") = "700" Else MyBase.Style.Remove("font-weight")
+                If aFont.Italic Then MyBase.Style.Item("font-style") = "italic" Else MyBase.Style.Remove("font-style")
+                If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline" Else MyBase.Style.Remove("text-decoration")
                 ' As in ACTUsersDropDown, strikeout overrides underline when both are set.
                 If aFont.Strikeout Then MyBase.Style.Item("text-decoration") = "line-through"
             End Set

@@ -69,34 +69,40 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Me.Style("Font")
+                Return CStr(ViewState("Font"))
             End Get
             Set(ByVal FontSpec As String)
                 ' FontConverter parses a spec such as "Arial, 9pt, style=Bold" using the current
                 ' UI culture, so the list separator and decimal mark follow that culture.
                 Dim fontConv As TypeConverter = TypeDescriptor.GetConverter(GetType(System.Drawing.Font))
                 Dim DrawingFont As System.Drawing.Font = DirectCast(fontConv.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, FontSpec), System.Drawing.Font)
+                ViewState("Font") = FontSpec
 
                 Me.Style("font-family") = DrawingFont.Name
                 ' Size is in points, so 9 becomes "9pt".
                 Me.Style("font-size") = DrawingFont.Size.ToString() + "pt"
-                ' Styles are only ever set, never removed. Assigning a non-bold font after a bold
-                ' one leaves font-weight at 700, and the same holds for italic and the text
+                ' Entries the new font lacks are removed. Assigning a non-bold font after a bold
+                ' one clears font-weight, and the same holds for italic and the text
                 ' decorations.
                 If DrawingFont.Bold = True Then
                     Me.Style("font-weight") = "700"
+                Else
+                    Me.Style.Remove("font-weight")
                 End If
 
                 If (DrawingFont.Italic = True) Then
                     Me.Style("font-style") = "italic"
+                Else
+                    Me.Style.Remove("font-style")
                 End If
                 If (DrawingFont.Underline = True) Then
                     Me.Style("text-decoration") = "underline"
+                Else
+                    Me.Style.Remove("text-decoration")
                 End If
-                ' Underline and strikeout share one CSS key. When both are set, line-through wins
-                ' because it is written last.
+                ' Underline and strikeout share one CSS key. When both are set, it keeps both.
                 If (DrawingFont.Strikeout = True) Then
-                    Me.Style("text-decoration") = "line-through"
+                    Me.Style("text-decoration") = If(DrawingFont.Underline, "underline line-through", "line-through")
                 End If
             End Set
         End Property

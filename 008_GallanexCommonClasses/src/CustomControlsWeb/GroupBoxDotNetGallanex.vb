@@ -90,7 +90,7 @@ Public Class GroupBoxDotNetGallanex
     <Browsable(False)> _
   Public Property Font() As String
         Get
-            Return Me.Style.Item("Font")
+            Return CStr(Me.ViewState("Font"))
         End Get
         Set(ByVal Value As String)
             Dim tc As System.ComponentModel.TypeConverter
@@ -122,6 +122,7 @@ Public Class GroupBoxDotNetGallanex
                 ' line-through only.
                 Me.Style.Item("text-decoration") = "line-through"
             End If
+            Me.ViewState("Font") = Value
 
         End Set
     End Property

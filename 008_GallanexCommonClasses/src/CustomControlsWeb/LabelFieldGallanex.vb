@@ -56,7 +56,7 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Font() As String
             Get
-                Return Style("Font")
+                Return CStr(ViewState("Font"))
 
             End Get
             Set(ByVal Value As String)
@@ -67,20 +67,27 @@ Namespace CustomControlsWeb
                 newFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value)
                 Style("font-family") = newFont.Name
                 Style("font-size") = newFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
-                ' Style flags are only added and never cleared. When both underline and strikeout
+                ' Style flags the font lacks are removed. When both underline and strikeout
                 ' are set, line-through wins.
                 If newFont.Bold = True Then
                     Style("font-weight") = "700"
+                Else
+                    Style.Remove("font-weight")
                 End If
                 If newFont.Italic = True Then
                     Style("font-style") = "italic"
+                Else
+                    Style.Remove("font-style")
                 End If
                 If newFont.Underline = True Then
                     Style("text-decoration") = "underline"
+                Else
+                    Style.Remove("text-decoration")
                 End If
                 If newFont.Strikeout = True Then
                     Style("text-decoration") = "line-through"
                 End If
+                ViewState("Font") = Value
                 newFont.Dispose()
             End Set
         End Property
