@@ -64,10 +64,10 @@ Partial Public Class Opportunities
 			If dt.Columns("OPPORTUNITY ActivitiesNext") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesNext", Type.GetType("System.DateTime"))
 			If dt.Columns("OPPORTUNITY ActivitiesLast") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesLast", Type.GetType("System.DateTime"))
 			If dt.Columns("OPPORTUNITY GROSSMARGINPERCENTAGE") Is Nothing Then dt.Columns.Add("OPPORTUNITY GROSSMARGINPERCENTAGE", Type.GetType("System.Decimal"))
-			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentage") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Int32"))
+			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentage") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Decimal"))
 			If dt.Columns("OPPORTUNITY ActivitiesOpenDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesOpenDuration", Type.GetType("System.Int32"))
 			If dt.Columns("OPPORTUNITY ActivitiesClosedDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedDuration", Type.GetType("System.Int32"))
-			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentageDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Int32"))
+			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentageDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Decimal"))
 
 			For Each lField As Act.Framework.MutableEntities.MutableEntityFieldDescriptor In HostFramework.Opportunities.GetFieldDescriptors()
 				Dim mColumnName As String = "OPPORTUNITY " & lField.ColumnName

@@ -95,10 +95,10 @@ Partial Public Class Opportunities
 			If dt.Columns("OPPORTUNITY ActivitiesLast") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesLast", Type.GetType("System.DateTime"))
 
 			If dt.Columns("OPPORTUNITY GROSSMARGINPERCENTAGE") Is Nothing Then dt.Columns.Add("OPPORTUNITY GROSSMARGINPERCENTAGE", Type.GetType("System.Decimal"))
-			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentage") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Int32"))
+			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentage") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Decimal"))
 			If dt.Columns("OPPORTUNITY ActivitiesOpenDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesOpenDuration", Type.GetType("System.Int32"))
 			If dt.Columns("OPPORTUNITY ActivitiesClosedDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedDuration", Type.GetType("System.Int32"))
-			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentageDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Int32"))
+			If dt.Columns("OPPORTUNITY ActivitiesClosedPercentageDuration") Is Nothing Then dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Decimal"))
 
 			' Each descriptor yields up to two columns, one named by alias or column name and one
 			' by display name.

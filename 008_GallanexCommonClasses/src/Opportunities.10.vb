@@ -115,7 +115,7 @@ Partial Public Class Opportunities
                 dt.Columns.Add("OPPORTUNITY GROSSMARGINPERCENTAGE", Type.GetType("System.Decimal"))
             End If
             If dt.Columns("OPPORTUNITY ActivitiesClosedPercentage") Is Nothing Then
-                dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Int32"))
+                dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentage", Type.GetType("System.Decimal"))
             End If
             If dt.Columns("OPPORTUNITY ActivitiesOpenDuration") Is Nothing Then
                 dt.Columns.Add("OPPORTUNITY ActivitiesOpenDuration", Type.GetType("System.Int32"))
@@ -124,7 +124,7 @@ Partial Public Class Opportunities
                 dt.Columns.Add("OPPORTUNITY ActivitiesClosedDuration", Type.GetType("System.Int32"))
             End If
             If dt.Columns("OPPORTUNITY ActivitiesClosedPercentageDuration") Is Nothing Then
-                dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Int32"))
+                dt.Columns.Add("OPPORTUNITY ActivitiesClosedPercentageDuration", Type.GetType("System.Decimal"))
             End If
             '
             

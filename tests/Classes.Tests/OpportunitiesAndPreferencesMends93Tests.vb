@@ -44,7 +44,7 @@ Public Class OpportunitiesAndPreferencesMends93Tests
         Assert.Null(Opportunities.GetOpportunityFieldDescriptorByANY("Budget", LogOn()))
     End Sub
 
-    ''' <summary>An opportunity whose only activity is cleared shows its activities as all closed, 1 (it showed 0).</summary>
+    ''' <summary>An opportunity whose only activity is cleared shows its activities as all closed, 1 (it showed 0); with one open as well, half, 0.5.</summary>
     <Fact>
     Public Sub AnOpportunityWithOnlyClearedActivitiesShowsThemAllClosed()
         Dim Framework As Act.Framework.ActFramework = LogOn()
@@ -60,7 +60,16 @@ Public Class OpportunitiesAndPreferencesMends93Tests
         ' Called by reflection: the test project does not reference the Janus library of its grid parameter.
         GetType(Opportunities).GetMethod("PopulateOpportunityRowGridExMutable").Invoke(Nothing, New Object() {Framework, Row, Opportunity, Nothing, "", Nothing, True, False, False, False, False, False, False})
 
-        Assert.Equal(1, CInt(Row("OPPORTUNITY ActivitiesClosedPercentage")))
+        Assert.Equal(1D, CDec(Row("OPPORTUNITY ActivitiesClosedPercentage")))
+
+        ' With the open sample meeting linked too, half of them are closed (the column's whole numbers rounded it to 0).
+        Dim Meeting As Act.Framework.Activities.Activity = Activities.GetActivityByGuid(Framework, New Guid("00000000-0000-0000-0006-000000000002"), Act.Framework.Activities.FirstInstanceRestriction.All, False)
+        Meeting.SetOpportunities(Framework.Opportunities.GetOpportunityAsOpportunityList(Opportunity))
+        Meeting.Update()
+        Row = Table.Rows.Add()
+        GetType(Opportunities).GetMethod("PopulateOpportunityRowGridExMutable").Invoke(Nothing, New Object() {Framework, Row, Opportunity, Nothing, "", Nothing, True, False, False, False, False, False, False})
+
+        Assert.Equal(0.5D, CDec(Row("OPPORTUNITY ActivitiesClosedPercentage")))
     End Sub
 
     ''' <summary>View preferences asked to be shared when no shared folder is set read the local defaults (they read nothing).</summary>
