@@ -153,11 +153,11 @@ Public Class usrDateTimePicker
                     ' Math.Round rounds halves to even, so 375 days gives 12 - 12, shown as "+1y
                     ' 0m ".
                     If lngDD > 365 Then
-                        Me.txtAge.Text = "+" & Convert.ToString(Math.Floor(lngDD / 365.25)) & "y " & (Convert.ToInt32(Math.Round(lngDD / 30) - (Math.Floor(lngDD / 365.25) * 12))).ToString & "m "
+                        Me.txtAge.Text = "+" & Convert.ToString(Math.Floor(lngDD / 365.25)) & "y " & Math.Min(11, Convert.ToInt32(Math.Round(lngDD / 30) - (Math.Floor(lngDD / 365.25) * 12))).ToString & "m "
                     ElseIf lngDD > 30 Then
                         ' For example, 45 days gives "+1m 15d".
                         Me.txtAge.Text = "+" & (Convert.ToInt32(Math.Floor(lngDD / 30))).ToString & "m " & (lngDD - Convert.ToInt32(Math.Floor(lngDD / 30)) * 30).ToString & "d"
-                    Else
+                    ElseIf Not Me.pnlTime.Visible Then
                         Me.txtAge.Text = "+" & (lngDD - Convert.ToInt32(Math.Floor(lngDD / 30)) * 30).ToString & "d"
                     End If
                 Else
@@ -219,7 +219,7 @@ Public Class usrDateTimePicker
 
     ''' <summary>
     ''' Turns typed times into "h:mm AM" form. The steps run in order, and each step reads the text
-    ''' left by the one before it. An AM or PM marker is added even when the list uses a 24-hour
+    ''' left by the one before it. An AM or PM marker is added only when the culture uses a 12-hour
     ''' clock.
     ''' </summary>
     Private Sub cboStartTime_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboStartTime.Validating
@@ -232,7 +232,7 @@ Public Class usrDateTimePicker
 
             If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("P") <> -1 Then cboStartTime.Text = cboStartTime.Text.ToUpper.Replace("P", " PM")
 
-            If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("AM") = -1 Then
+            If cboStartTime.Text.ToUpper.IndexOf("PM") = -1 And cboStartTime.Text.ToUpper.IndexOf("AM") = -1 And System.Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("tt") = True Then
                 ' With no marker typed, the marker follows the current time of day, not the hour
                 ' that was typed.
                 If Now.TimeOfDay.Hours >= 12 Then
@@ -243,10 +243,10 @@ Public Class usrDateTimePicker
             End If
 
             If cboStartTime.Text.ToUpper.IndexOf(":") = -1 Then
-                ' Runs only after a marker was added, so the lengths include " AM" or " PM". For
+                ' In a 12-hour culture a marker was added first, so the lengths include " AM" or " PM". For
                 ' example, "930 PM" becomes "9:30 PM" and "1030 AM" becomes "10:30 AM".
                 If cboStartTime.Text.Length = 5 Then
-                    cboStartTime.Text = cboStartTime.Text.Substring(0, 1) & ":" & cboStartTime.Text.Substring(1)
+                    cboStartTime.Text = cboStartTime.Text.Substring(0, 2) & ":00" & cboStartTime.Text.Substring(2)
                 ElseIf cboStartTime.Text.Length = 6 Then
                     cboStartTime.Text = cboStartTime.Text.Substring(0, 1) & ":" & cboStartTime.Text.Substring(1)
                 ElseIf cboStartTime.Text.Length = 7 Then
