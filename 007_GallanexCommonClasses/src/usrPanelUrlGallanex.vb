@@ -19,13 +19,13 @@ Public Class usrPanelUrlGallanex
 
     Private _PanelTitleHover As String = String.Empty
     Private _PanelTooltip As String = String.Empty
-    Private _PanelTitle As String = String.Empty
+    Private _PanelTitle As String = "Panel Title"
 
     Private _PanelShowTitle As Boolean = True
-    Private _PanelShowHelp As Boolean = False
-    Private _PanelShowVideo As Boolean = False
+    Private _PanelShowHelp As Boolean = True
+    Private _PanelShowVideo As Boolean = True
 
-    <ComponentModel.DefaultValue(False), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowHelp() As Boolean
+    <ComponentModel.DefaultValue(True), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowHelp() As Boolean
         Get
             Return _PanelShowHelp
         End Get
@@ -36,7 +36,7 @@ Public Class usrPanelUrlGallanex
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(False), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowVideo() As Boolean
+    <ComponentModel.DefaultValue(True), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelShowVideo() As Boolean
         Get
             Return _PanelShowVideo
         End Get
@@ -58,7 +58,7 @@ Public Class usrPanelUrlGallanex
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(""), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelTitle() As String
+    <ComponentModel.DefaultValue("Panel Title"), ComponentModel.Browsable(True), ComponentModel.Category("Custom")> Public Property PanelTitle() As String
         Get
             Return _PanelTitle
         End Get
@@ -175,6 +175,7 @@ Public Class usrPanelUrlGallanex
         InitializeComponent()
         ' Replaces the designer's Menu colour so the bar starts in the unselected shade.
         pnlTitlebar.BackColor = ColorTitleUnSelected
+        llblPanelTitle.Text = _PanelTitle
 
         ' Both labels share one hover routine, which tells them apart by sender name.
         AddHandler llHelp.MouseHover, AddressOf Tooltip_MouseHover
