@@ -16,7 +16,7 @@ Partial Public Class usrRTFEditor
 
 #Region " Public Interface "
 
-    <ComponentModel.Description("Set the default path to open when inserting a document."), ComponentModel.Browsable(True), ComponentModel.Category("Custom"), ComponentModel.TypeConverter(GetType(System.Windows.Forms.Design.FolderNameEditor))> _
+    <ComponentModel.Description("Set the default path to open when inserting a document."), ComponentModel.Browsable(True), ComponentModel.Category("Custom"), ComponentModel.Editor(GetType(System.Windows.Forms.Design.FolderNameEditor), GetType(System.Drawing.Design.UITypeEditor))> _
 Public Property InsertDocumentPath() As Object
         Get
             Return _InsertDocumentPath
