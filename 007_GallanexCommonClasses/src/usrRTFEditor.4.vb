@@ -24,11 +24,14 @@ Partial Public Class usrRTFEditor
                     verFile.Title = "insert document"
                     If verFile.ShowDialog(Me) = DialogResult.OK Then
                         Dim filestream As New StreamReader(verFile.FileName)
-                        ' The file's content replaces the current selection as RTF. Read errors
-                        ' are caught and logged by the outer Try.
-                        RichTextBox1.SelectedRtf = filestream.ReadToEnd()
-                        filestream.Close()
-                        filestream = Nothing
+                        Try
+                            ' The file's content replaces the current selection as RTF. Read errors
+                            ' are caught and logged by the outer Try.
+                            RichTextBox1.SelectedRtf = filestream.ReadToEnd()
+                        Finally
+                            filestream.Close()
+                            filestream = Nothing
+                        End Try
                     End If
                 Case mnuInset_ShortDate.Key
                     RichTextBox1.SelectedText = Now().ToShortDateString
@@ -347,9 +350,10 @@ Partial Public Class usrRTFEditor
     End Sub
 
     Private Sub SpellCheck()
+        Dim MyWord As Word.ApplicationClass = Nothing
         Try
 
-            Dim MyWord As New Word.ApplicationClass
+            MyWord = New Word.ApplicationClass
             MyWord.Visible = True
 
             Dim wordDoc As Word.Document = MyWord.Documents.Add
@@ -385,6 +389,7 @@ Partial Public Class usrRTFEditor
             wordDoc.Close(False)
 
             MyWord.Quit()
+            MyWord = Nothing
             System.Windows.Forms.Application.DoEvents()
 
             ' Fires after every completed check, even when nothing was changed.
@@ -402,6 +407,13 @@ Partial Public Class usrRTFEditor
                 "Spell Checker")
         Catch Ex As Exception
             LogError.Write(Ex, "SpellOrGrammarCheck")
+        Finally
+            If MyWord IsNot Nothing Then
+                Try
+                    MyWord.Quit(False)
+                Catch qe As Exception
+                End Try
+            End If
         End Try
     End Sub
 
