@@ -59,7 +59,7 @@ Partial Public Class Activities
             GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Character, "ACTIVITY", "Organizer", "Organizer", "Organizer", False)
             GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.DateTimeOffset, "ACTIVITY", "OriginalTime", "OriginalTime", "OriginalTime", False)
             GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Integer, "ACTIVITY", "PrioritySortId", "PrioritySortId", "PrioritySortId", False)
-            GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.MEMO, "ACTIVITY", "Private", "Private", "Private", lVisible)
+            GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Logical, "ACTIVITY", "Private", "Private", "Private", lVisible)
             GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Character, "ACTIVITY", "Resources", "Resources", "Resources", False)
             GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.Logical, "ACTIVITY", "Recurring", "Recurring", "Recurring", lVisible)
             ' The caption here, "Recurring Specification", differs from the field name
