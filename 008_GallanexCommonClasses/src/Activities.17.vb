@@ -425,7 +425,7 @@ Partial Public Class Activities
         Try
             If Not System.IO.File.Exists(FileName) Then
 
-                If ProductName Is "Impact - Calendar View Plus" Then
+                If ProductName = "Impact - Calendar View Plus" Then
 
                     strOldFileName = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V5\Calendar View Plus\ColorRules.xml"
                     If File.Exists(strOldFileName) Then
@@ -446,7 +446,7 @@ Partial Public Class Activities
                     End If
                 End If
 
-                If ProductName Is "Impact - Task List Plus" Then
+                If ProductName = "Impact - Task List Plus" Then
                     strOldFileName = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\\Gallanex Impact V5\Task List Plus\ColorRules.xml"
                     If File.Exists(strOldFileName) Then
                         rReturn.ReadXml(strOldFileName)
