@@ -134,7 +134,9 @@ Partial Public Class Activities
                     Return False
                 Else
                     ' In modal mode, True is returned only when the form closes with OK.
-                    If ProjectEdit.ShowDialog() = DialogResult.OK Then
+                    Dim dlgResult As DialogResult = ProjectEdit.ShowDialog()
+                    ProjectEdit.Dispose()
+                    If dlgResult = DialogResult.OK Then
                         Return True
                     Else
                         Return False
@@ -367,6 +369,7 @@ Public Class ACTMenusStyles
                 ' White is painted over the whole item first, so each branch below only draws over
                 ' it.
                 e.Graphics.FillRectangle(oBrush, e.Bounds)
+                oBrush.Dispose()
 
                 ' Dessiner la sélection rectangulaire de couleur de l'item(bleue)
                 If (e.State And DrawItemState.Selected) <> 0 Then
@@ -395,11 +398,15 @@ Public Class ACTMenusStyles
 
                     e.Graphics.FillRectangle(oBrush, oRect)
 
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), oRect)
+                    Using oPen As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(oPen, oRect)
+                    End Using
 
                     ' Dessiner une marque à coté du menuItem si ce dernier est coché
                     If Me.isChecked Then
-                        e.Graphics.DrawIcon(GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using oCheckIcon As Icon = GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(oCheckIcon, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     ElseIf m_Icon IsNot Nothing Then
                         ' Dessiner l'icone associée au MenuItem
                         e.Graphics.DrawIcon(m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
@@ -418,7 +425,9 @@ Public Class ACTMenusStyles
 
                     ' Dessiner une marque à coté du menuItem si ce dernier est coché
                     If Me.isChecked Then
-                        e.Graphics.DrawIcon(GetEmbeddedIcon("MenuChecked.ico"), e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        Using oCheckIcon As Icon = GetEmbeddedIcon("MenuChecked.ico")
+                            e.Graphics.DrawIcon(oCheckIcon, e.Bounds.Left + 5, e.Bounds.Top + 5)
+                        End Using
                     ElseIf m_Icon IsNot Nothing Then
                         e.Graphics.DrawIcon(m_Icon, e.Bounds.Left + 5, e.Bounds.Top + 5)
                     End If
@@ -426,6 +435,7 @@ Public Class ACTMenusStyles
                     oBrush = SystemBrushes.Menu
                     oBrush = New SolidBrush(Color.White)
                     e.Graphics.FillRectangle(oBrush, oRect)
+                    oBrush.Dispose()
 
                 End If
 
@@ -484,7 +494,9 @@ Public Class ACTMenusStyles
 
             Dim str As String = String.Empty
             str = System.Reflection.Assembly.GetExecutingAssembly.GetName.Name & "." & strName
-            Return New Icon(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(str.Substring(str.IndexOf(".") + 1)))
+            Using oStream As Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(str.Substring(str.IndexOf(".") + 1))
+                Return New Icon(oStream)
+            End Using
         End Function
     End Class
 
@@ -572,7 +584,9 @@ Public Class ACTMenusStyles
 
                     e.Graphics.FillRectangle(oBrush, oRectClientSel)
 
-                    e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(0, 0, 255))), oRectClientSel)
+                    Using oPen As New Pen(Color.FromArgb(0, 0, 255))
+                        e.Graphics.DrawRectangle(oPen, oRectClientSel)
+                    End Using
 
                 Else
                     ' Draw the image barre cell
@@ -591,7 +605,9 @@ Public Class ACTMenusStyles
 
                     oBrush = SystemBrushes.Menu
 
-                    e.Graphics.DrawLine(New Pen(New SolidBrush(Color.FromArgb(172, 168, 153))), oRect.X, oRect.Y, oRect.X + oRect.Width, oRect.Y)
+                    Using oPen As New Pen(Color.FromArgb(172, 168, 153))
+                        e.Graphics.DrawLine(oPen, oRect.X, oRect.Y, oRect.X + oRect.Width, oRect.Y)
+                    End Using
 
                 End If
 
