@@ -190,7 +190,7 @@ Partial Public Class Activities
             '*** Schedule For Filter
             If Not (UserGuids Is Nothing) Then
                 If (UserGuids.Length > 0) Then
-                    alFilterCriteria.Add(New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.ActivitySysRecordID), UserGuids))
+                    alFilterCriteria.Add(New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.ActivityScheduledForUserID), UserGuids))
                 End If
             End If
 
