@@ -91,7 +91,9 @@ Partial Public Class AttachedToCustomTable
                                                             ' image height. Custom-table pictures further down
                                                             ' are instead stretched to the full BoundImageSize.
                                                             bmp = CType(Utilities.Images.CreateThumbNail(bmp, gridCell.Column.BoundImageSize.Height), Bitmap)
+                                                            Dim oldImage As Image = gridCell.Image
                                                             gridCell.Image = bmp
+                                                            If oldImage IsNot Nothing AndAlso oldImage IsNot bmp Then oldImage.Dispose()
                                                             ' These settings are made on the column, not the
                                                             ' cell, so once any row shows a picture they apply
                                                             ' to every cell in that column.
@@ -118,25 +120,24 @@ Partial Public Class AttachedToCustomTable
                                                     If cstParent IsNot Nothing Then
                                                         Dim concatValue As String = String.Empty
                                                         ' If a lookup fails partway through the linked
-                                                        ' contacts, the error is swallowed and the text
-                                                        ' built so far is still written to the cell below.
+                                                        ' contacts, the error is passed on and logged, and
+                                                        ' the cell is not written.
                                                         Try
                                                             For Each contactRecord As Act.Framework.Contacts.Contact In cstParent.GetContacts(Nothing)
-                                                                ' With Option Strict Off, comparing to Nothing with
-                                                                ' = treats an empty string like a missing value, so
-                                                                ' both take the Else branch. A missing value adds an
+                                                                ' An empty string and a missing value both give
+                                                                ' a blank entry. A missing value adds an
                                                                 ' empty entry only after something has been written.
                                                                 ' For example, "A", missing, "C" gives "A, , C", but
                                                                 ' missing, "B", "C" gives "B, C" because leading
                                                                 ' blanks are dropped.
-                                                                If Not contactDescriptor.GetValue(contactRecord) = Nothing Then
+                                                                If contactDescriptor.GetValue(contactRecord) IsNot Nothing Then
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & contactDescriptor.GetValue(contactRecord).ToString
                                                                 Else
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & String.Empty
                                                                 End If
                                                             Next
                                                         Catch ex As Exception
-
+                                                            Throw
                                                         End Try
                                                         ' If there are no linked contacts, the cell is set
                                                         ' to an empty string.
@@ -187,14 +188,14 @@ Partial Public Class AttachedToCustomTable
                                                             ' Empty or missing values are blank entries, and
                                                             ' leading blanks are dropped.
                                                             For Each companyRecord As Act.Framework.Companies.Company In cstParent.GetCompanies(Nothing)
-                                                                If Not companyDescriptor.GetValue(companyRecord) = Nothing Then
+                                                                If companyDescriptor.GetValue(companyRecord) IsNot Nothing Then
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & companyDescriptor.GetValue(companyRecord).ToString
                                                                 Else
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & String.Empty
                                                                 End If
                                                             Next
                                                         Catch ex As Exception
-
+                                                            Throw
                                                         End Try
                                                         gridCell.Text = concatValue
                                                     End If
@@ -242,14 +243,14 @@ Partial Public Class AttachedToCustomTable
                                                             ' Empty or missing values are blank entries, and
                                                             ' leading blanks are dropped.
                                                             For Each groupRecord As Act.Framework.Groups.Group In cstParent.GetGroups(Nothing)
-                                                                If Not groupsFieldDescriptor.GetValue(groupRecord) = Nothing Then
+                                                                If groupsFieldDescriptor.GetValue(groupRecord) IsNot Nothing Then
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & groupsFieldDescriptor.GetValue(groupRecord).ToString
                                                                 Else
                                                                     concatValue = IIf(concatValue = String.Empty, "", concatValue & ", ") & String.Empty
                                                                 End If
                                                             Next
                                                         Catch ex As Exception
-
+                                                            Throw
                                                         End Try
                                                         gridCell.Text = concatValue
                                                     End If
@@ -391,14 +392,14 @@ Partial Public Class AttachedToCustomTable
                                     ' IF TRUE GET THAT PARENT ENTITY AND CONTINUE
 
                                     If cstParent Is Nothing Then
-                                        ' A failed lookup of the row's own record is swallowed
-                                        ' without logging, which leaves every remaining cell in
+                                        ' A failed lookup of the row's own record is logged,
+                                        ' which leaves every remaining cell in
                                         ' this branch empty.
                                         Try
 
                                             cstParent = CustomSubEntity.GetCustomSubEntityByGuid(New Guid(e.Row.DataRow(RecordGUIDColumnKey).ToString), ChildEntityManager)
                                         Catch ex As Exception
-
+                                            Utilities.LogError.Write(ex, "FormatRow:Visible:PARENT")
                                         End Try
                                     End If
 
