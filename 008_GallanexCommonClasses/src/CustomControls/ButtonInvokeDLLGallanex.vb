@@ -81,7 +81,7 @@ Public Class ButtonDynamicDLLGallanex
     End Property
 
     <Browsable(True)> _
-    <TypeConverter(GetType(System.Windows.Forms.Design.FileNameEditor))> _
+    <Editor(GetType(System.Windows.Forms.Design.FileNameEditor), GetType(UITypeEditor))> _
     <Category("Custom")> _
    <Description("The name of the DLL to load. The DLL can be in the Plugins folder. Example 'mydll.dll'" & vbCr & "TECH NOTE: reqwuires a reference to Gallanex.Common.Classes.DLL")> Property DllFileName As String
         Get
@@ -93,7 +93,6 @@ Public Class ButtonDynamicDLLGallanex
     End Property
 
     <Browsable(True)> _
-    <TypeConverter(GetType(System.Windows.Forms.Design.FileNameEditor))> _
     <Category("Custom")> _
     <Description("The name of the class to invoke in the DLL. Example: GallanexAddons.AfterDatabaseLock.SDKExample")> Property DllClass As String
         Get
@@ -105,7 +104,6 @@ Public Class ButtonDynamicDLLGallanex
     End Property
 
     <Browsable(True)> _
-    <TypeConverter(GetType(System.Windows.Forms.Design.FileNameEditor))> _
     <Category("Custom")> _
     <Description("The name of the method to invoke in the class. Example: RunCustomCode" & vbCr & "Method Example: Public Shared Function RunCustomCode(ByVal form As Gallanex.Common.Classes.frmSubEntityItemEditGallanex) As Boolean")> Property DllMethod As String
         Get
