@@ -285,6 +285,9 @@ Public Class CheckBoxGallanex
             Return _EntityBindingSource
         End Get
         Set(ByVal bs As System.Windows.Forms.BindingSource)
+            If _EntityBindingSource IsNot Nothing Then
+                RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+            End If
             _EntityBindingSource = bs
 
             If bs IsNot Nothing Then
