@@ -181,6 +181,7 @@ Public Class PanelGallanex
                     End If
                     ' Upper-casing makes the match case-insensitive, so "Text" and "TEXT" take the
                     ' same branch.
+                    If sACT Is Nothing Then sACT = System.String.Empty
                     sACT = sACT.ToUpper
                     Select Case sACT
                         Case "VALUE"
