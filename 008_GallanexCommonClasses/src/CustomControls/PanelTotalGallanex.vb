@@ -41,7 +41,7 @@ Namespace CustomControls
             End Set
         End Property
         Private _TotalTarget As Integer = 100
-        <System.ComponentModel.Category("Custom"), System.ComponentModel.Browsable(True), System.ComponentModel.Description("The alignmnent of the total at teh bottom of the panel."), System.ComponentModel.DefaultValue("c")> _
+        <System.ComponentModel.Category("Custom"), System.ComponentModel.Browsable(True), System.ComponentModel.Description("The alignmnent of the total at teh bottom of the panel."), System.ComponentModel.DefaultValue(GetType(System.Drawing.ContentAlignment), "MiddleRight")> _
         Public Property TotalAlignment() As System.Drawing.ContentAlignment
             Get
                 Return _TotalAlignment
