@@ -56,11 +56,9 @@ Public ReadOnly Property TabPagesGallanex() As System.Windows.Forms.TabControl.T
                 If value = False Then
 
 
-                    ' Page bounds are in this control's client coordinates, the same space Region
-                    ' uses, so the clip keeps the page area and cuts off the header strip. The
-                    ' first page's bounds are used for every page, and at least one page must
-                    ' exist.
-                    Region = New Region(New System.Drawing.RectangleF(TabPages(0).Left, TabPages(0).Top, TabPages(0).Width, TabPages(0).Height))
+                    ' The display rectangle is in this control's client coordinates, the same space
+                    ' Region uses, so the clip keeps the page area and cuts off the header strip.
+                    Region = New Region(Me.DisplayRectangle)
 
                 Else
                     ' Removing the region shows the whole control again, headers included.
@@ -171,6 +169,10 @@ Public Property ACTSecurity() As String
 
         End If
 
+    End Sub
+    Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
+        If Not _ShowTabsHeader Then ShowTabs = False
     End Sub
     Private Sub me_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
         Try
