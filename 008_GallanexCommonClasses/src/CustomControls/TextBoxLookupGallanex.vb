@@ -434,6 +434,7 @@ Namespace CustomControls
                 Return Me._EntityBindingSource
             End Get
             Set(ByVal value As BindingSource)
+                If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 Me._EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding means assigning the same source twice never registers
@@ -695,7 +696,7 @@ Namespace CustomControls
 
         ''' <summary>
         ''' Always resolves Text as a contact GUID, whatever ACTTable is. Non-GUID text throws
-        ''' inside New Guid and is swallowed, so the click does nothing.
+        ''' inside New Guid and is logged, so the click does nothing.
         ''' </summary>
         Private Sub UseHyperlink()
             Try
@@ -707,6 +708,7 @@ Namespace CustomControls
                     ACTAPPFunctions.ShowContact(Me.HostApplication, cont)
                 End If
             Catch ex As Exception
+                LogError.Write(ex, "UseHyperlink")
             End Try
         End Sub
 
@@ -725,8 +727,8 @@ Namespace CustomControls
                 ' Focus that arrives at the label without a prior MouseDown on it goes back to the
                 ' text box.
                 Me.Focus()
-                bLinkClicked = False  'reset link flag
             End If
+            bLinkClicked = False  'reset link flag
         End Sub
 
         Private Sub lblLinkLabel_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
