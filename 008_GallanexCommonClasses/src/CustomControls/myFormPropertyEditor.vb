@@ -41,7 +41,10 @@ Namespace _ComponentEditors
                 Return editedValue
             Catch ex As Exception
 
+            Finally
+                lbxSecurityList.Dispose()
             End Try
+            Return value
 
         End Function
 
