@@ -140,6 +140,9 @@ Namespace CustomControls
             End Get
 
             Set(ByVal Value As BindingSource)
+                If Not Me._EntityBindingSource Is Nothing Then
+                    RemoveHandler Me._EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
+                End If
                 Me._EntityBindingSource = Value
 
                 ' Removing before adding keeps the handler from being attached twice when the same
