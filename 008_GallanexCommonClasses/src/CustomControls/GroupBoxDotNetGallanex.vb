@@ -61,16 +61,18 @@ Public Property ShowMiniClearButton() As Boolean
         End Get
         Set(ByVal value As Boolean)
             _ShowMiniClearButton = value
-            ' This shrinks the shared button to a 10 x 10 "x" in a 6-point bold font.
-            ' ShowClearButton sets the text, size and font back.
-            btnClear.Text = "x"
-            btnClear.Font = New Font(btnClear.Font.FontFamily, 6, FontStyle.Bold)
-            btnClear.Width = 10
-            btnClear.Height = 10
-            ' On a 200-wide box the 10-wide button lands at X = 182, Y = 2.
-            btnClear.Location = New System.Drawing.Point(Me.Width - btnClear.Width - 8, 2)
+            If value Then
+                ' This shrinks the shared button to a 10 x 10 "x" in a 6-point bold font.
+                ' ShowClearButton sets the text, size and font back.
+                btnClear.Text = "x"
+                btnClear.Font = New Font(btnClear.Font.FontFamily, 6, FontStyle.Bold)
+                btnClear.Width = 10
+                btnClear.Height = 10
+                ' On a 200-wide box the 10-wide button lands at X = 182, Y = 2.
+                btnClear.Location = New System.Drawing.Point(Me.Width - btnClear.Width - 8, 2)
+            End If
 
-            btnClear.Visible = value
+            btnClear.Visible = value OrElse _ShowClearButton
             Me.Invalidate()
         End Set
     End Property
