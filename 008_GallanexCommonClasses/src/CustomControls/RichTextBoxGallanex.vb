@@ -314,7 +314,12 @@ Partial Public Class RichTextBoxGallanex
                 System.IO.File.Delete(FileName)
             End If
 
-            Me.richEditControl1.SaveDocument(FileName, DocumentFormat.Rtf)
+            Dim saveFormat As DocumentFormat = DocumentFormat.Rtf
+            If filetype = RichTextBoxStreamType.PlainText OrElse filetype = RichTextBoxStreamType.UnicodePlainText OrElse filetype = RichTextBoxStreamType.TextTextOleObjs Then
+                saveFormat = DocumentFormat.PlainText
+            End If
+
+            Me.richEditControl1.SaveDocument(FileName, saveFormat)
             Return True
 
         Catch ex As Exception
