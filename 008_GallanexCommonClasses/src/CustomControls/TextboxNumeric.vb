@@ -152,8 +152,10 @@ Public Class TextBoxNumericGallanex
         If Not ACTFieldDescriptor Is Nothing Then
             ' Formatting and key filtering read the type from ACTFieldDescriptor, not from the
             ' ACTFieldType property.
-            If (CType(ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType = FieldDataType.Double) Or (CType(ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType = FieldDataType.Integer) Then
+            If (CType(ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType = FieldDataType.Double) Then
                 allCharacters = "-0123456789" + System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator + System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator  ' allow a decimal point for double fields
+            ElseIf (CType(ACTFieldDescriptor, MutableEntities.MutableEntityFieldDescriptor).ACTFieldType = FieldDataType.Integer) Then
+                allCharacters = "-0123456789" + System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
             End If
         Else
             allCharacters = "-0123456789" + System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator + System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
