@@ -618,7 +618,7 @@ Namespace CustomControls
         End Sub
         ''' <summary>
         ''' Sets the contact as the application's current contact before showing it. Any failure,
-        ''' including text that is not a GUID, is swallowed, and the wait cursor reverts on the next
+        ''' including text that is not a GUID, is logged, and the wait cursor reverts on the next
         ''' cursor update.
         ''' </summary>
         Private Sub UseHyperlink()
@@ -630,8 +630,8 @@ Namespace CustomControls
                     ACTAPPFunctions.ShowContact(Me.HostApplication, contact)
                 End If
 
-            Catch
-
+            Catch ex As Exception
+                LogError.Write(ex, "UseHyperlink")
             End Try
         End Sub
         Private Sub lblLinkLabel_LinkClicked(ByVal sender As Object, _
