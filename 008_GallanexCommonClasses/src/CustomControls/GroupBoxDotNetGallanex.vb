@@ -174,6 +174,7 @@ Public Property BackColorWebTop() As System.Drawing.Color
                         sACT = TypeDescriptor.GetProperties(ctl).Item("ACTPropertyName").GetValue(ctl)
                     End If
                     ' Upper-casing makes the property-name match case-insensitive.
+                    If sACT Is Nothing Then sACT = System.String.Empty
                     sACT = sACT.ToUpper
                     Select Case sACT
                         Case "VALUE"

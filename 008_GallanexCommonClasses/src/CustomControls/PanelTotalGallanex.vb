@@ -141,6 +141,7 @@ Namespace CustomControls
                     If ComponentModel.TypeDescriptor.GetProperties(ctrl)("ACTPropertyName") IsNot Nothing Then
                         ACTPropertyName = ComponentModel.TypeDescriptor.GetProperties(ctrl)("ACTPropertyName").GetValue(ctrl)
                     End If
+                    If ACTPropertyName Is Nothing Then ACTPropertyName = String.Empty
                     ACTPropertyName = ACTPropertyName.ToUpper
                     Select Case ACTPropertyName
                         Case "VALUE"
