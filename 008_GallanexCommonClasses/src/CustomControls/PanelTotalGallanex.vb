@@ -15,7 +15,7 @@ Namespace CustomControls
 
 #Region " Properties "
 
-        <System.ComponentModel.DefaultValue("c"), System.ComponentModel.Browsable(True), System.ComponentModel.Description("Format string for the total. 'c' = currency, 'd' = decimal. Use 'd4' to increase the decimal places. "), System.ComponentModel.Category("Custom")> _
+        <System.ComponentModel.DefaultValue(100), System.ComponentModel.Browsable(True), System.ComponentModel.Description("Format string for the total. 'c' = currency, 'd' = decimal. Use 'd4' to increase the decimal places. "), System.ComponentModel.Category("Custom")> _
         Public Property TotalTarget() As Integer
             Get
                 Return _TotalTarget
