@@ -111,6 +111,7 @@ Namespace CustomControls
             Set(ByVal Value As Integer)
                 ' The high byte becomes alpha, so 0 gives transparent black, not Color.Empty.
                 _Color = Color.FromArgb(Value)
+                Me.SelectedColor = _Color
             End Set
         End Property
 
