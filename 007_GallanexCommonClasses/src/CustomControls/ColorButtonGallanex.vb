@@ -111,6 +111,7 @@ Public ReadOnly Property ACTPropertyName() As Object
         End Get
         Set(ByVal value As Integer)
             _Color = Color.FromArgb(value)
+            Me.SelectedColor = _Color
         End Set
     End Property
 
