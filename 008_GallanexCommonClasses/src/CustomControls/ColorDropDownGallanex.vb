@@ -66,7 +66,7 @@ Partial Public Class ColorDropDownGallanex
     ''Routine for holding current selected text
     Public ReadOnly Property SelectedText() As String
         Get
-            Return cboColor.SelectedText
+            Return cboColor.Text
         End Get
     End Property
 
@@ -85,9 +85,9 @@ Partial Public Class ColorDropDownGallanex
             Return _CustomColorNames
         End Get
         Set(ByVal Value As String())
-            ' This reloads the list with the custom names whatever the current ColorType is.
+            ' This reloads the list for the current ColorType.
             _CustomColorNames = Value
-            LoadColors(ColorEnum.CustomColor)
+            LoadColors(m_ColorEnum)
         End Set
     End Property
 
@@ -99,7 +99,7 @@ Partial Public Class ColorDropDownGallanex
         End Get
         Set(ByVal Value As String())
             _CustomColorColors = Value
-            LoadColors(ColorEnum.CustomColor)
+            LoadColors(m_ColorEnum)
         End Set
     End Property
 
@@ -111,7 +111,7 @@ Partial Public Class ColorDropDownGallanex
         End Get
         Set(ByVal Value As String())
             _KnownColors = Value
-            LoadColors(ColorEnum.KnownColor)
+            LoadColors(m_ColorEnum)
         End Set
     End Property
 
@@ -120,6 +120,7 @@ Partial Public Class ColorDropDownGallanex
 
         ''Initialize components
         InitializeComponent()
+        LoadColors(m_ColorEnum)
 
     End Sub
 
@@ -197,6 +198,7 @@ Partial Public Class ColorDropDownGallanex
 
             ''Set the index
             cboColor.SelectedIndex = Index
+            If Index = -1 Then m_SelectedColor = value
 
         End Set
     End Property
