@@ -141,7 +141,7 @@ Namespace CustomControls
                 If Not Me.Text = String.Empty Then
                     Select Case ACTFieldDescriptor.ACTFieldType
                         Case FieldDataType.Currency
-                            Return Convert.ToInt32(Strings.StripNonNumeric(Me.Text))
+                            Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Float
                             Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Real
@@ -215,7 +215,7 @@ Namespace CustomControls
                 If Not Me.Text = String.Empty Then
                     Select Case ACTFieldDescriptor.ACTFieldType
                         Case FieldDataType.Currency
-                            Return Convert.ToInt32(Strings.StripNonNumeric(Me.Text))
+                            Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Float
                             Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Real
@@ -246,8 +246,8 @@ Namespace CustomControls
                                 Case FieldDataType.Real
                                     Me.Text = Convert.ToSingle(value).ToString("n0")
                                 Case Else
-                                    If value.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
-                                        Me.Text = value.Substring(0, Me.MaxLength)
+                                    If value.ToString.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
+                                        Me.Text = value.ToString.Substring(0, Me.MaxLength)
                                     Else
                                         Me.Text = value
                                     End If
@@ -280,7 +280,7 @@ Namespace CustomControls
                 If Not Me.Text = String.Empty Then
                     Select Case ACTFieldDescriptor.ACTFieldType
                         Case FieldDataType.Currency
-                            Return Convert.ToInt32(Strings.StripNonNumeric(Me.Text))
+                            Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Float
                             Return Convert.ToDecimal(Strings.StripNonNumeric(Me.Text))
                         Case FieldDataType.Real
@@ -311,8 +311,8 @@ Namespace CustomControls
                                 Case FieldDataType.Real
                                     Me.Text = Convert.ToSingle(value).ToString("n0")
                                 Case Else
-                                    If value.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
-                                        Me.Text = value.Substring(0, Me.MaxLength)
+                                    If value.ToString.Length > Me.MaxLength And (Not Me.MaxLength = 0) Then
+                                        Me.Text = value.ToString.Substring(0, Me.MaxLength)
                                     Else
                                         Me.Text = value
                                     End If
@@ -784,6 +784,7 @@ Namespace CustomControls
 
                                 ' Every numeric type gets the key filter, including ShortInteger,
                                 ' which keeps the default "Value" binding member.
+                                If Not Me.ACTFieldDescriptor Is Nothing Then
                                 Select Case Me.ACTFieldDescriptor.ACTFieldType
                                     Case FieldDataType.Currency
                                         AddHandler Me.KeyPress, AddressOf Me_KeyPressNumbers
@@ -794,6 +795,7 @@ Namespace CustomControls
                                     Case FieldDataType.ShortInteger
                                         AddHandler Me.KeyPress, AddressOf Me_KeyPressNumbers
                                 End Select
+                                End If
 
                             End If
                         End If
