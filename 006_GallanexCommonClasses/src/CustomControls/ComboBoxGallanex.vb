@@ -393,8 +393,8 @@ Public Class ComboBoxGallanex
                                 Case Else
                                     'Catch the issue when the text is longer than the max length and u get an error
                                     'The changes made here are like change in the value length.
-                                    If value.Length > MaxLength And MaxLength <> 0 Then
-                                        Me.Text = value.Substring(0, MaxLength)
+                                    If value.ToString.Length > MaxLength And MaxLength <> 0 Then
+                                        Me.Text = value.ToString.Substring(0, MaxLength)
                                     Else
                                         Me.Text = value
                                     End If
