@@ -524,13 +524,13 @@ TypeConverter(GetType(ACTTableTypeConverterWithEntity)), _
                                     ElseIf ACTLookupField.ToString.ToUpper = "Product SKU".ToUpper Or ACTLookupField.ToString.ToUpper = "ItemNumber".ToUpper Then
                                         dataFromLookupTable = prd.ItemNumber
                                     ElseIf ACTLookupField.ToString.ToUpper = "Product Cost".ToUpper Or ACTLookupField.ToString.ToUpper = "Cost".ToUpper Then
-                                        dataFromLookupTable = CStr(prd.Cost)
+                                        dataFromLookupTable = prd.ItemNumber
                                     ElseIf ACTLookupField.ToString.ToUpper = "Product Price".ToUpper Or ACTLookupField.ToString.ToUpper = "Price".ToUpper Then
-                                        dataFromLookupTable = CStr(prd.Price)
+                                        dataFromLookupTable = prd.ItemNumber
                                     End If
 
                                     ' The current text and each product attribute are compared in
-                                    ' upper case. Cost and price are compared as their CStr text.
+                                    ' upper case. Cost and price lookups are compared by item number, as listed.
                                     If Value.ToString.ToUpper = dataFromLookupTable.ToString.ToUpper Then
                                         If parentFieldSelection.ToUpper = "Product Name".ToUpper Or parentFieldSelection.ToUpper = "Name".ToUpper Then
                                             parentID = prd.Name
