@@ -53,7 +53,7 @@ Public Class CheckBoxGallanex
                 font1 = DirectCast(cvt.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), System.Drawing.Font)
 
                 Me.Style.Item("font-family") = font1.Name
-                Me.Style.Item("font-size") = font1.Size.ToString + "pt"
+                Me.Style.Item("font-size") = font1.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
                 If font1.Bold Then
                     Me.Style.Item("font-weight") = "700"
                 Else
