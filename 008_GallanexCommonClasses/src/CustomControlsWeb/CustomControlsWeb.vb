@@ -85,13 +85,14 @@ Namespace CustomControlsWeb
                 aFont = cvt.ConvertFromString(Nothing, CultureInfo.CurrentUICulture, Value)
                 ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
-                MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
+                MyBase.Style.Item("font-size") = aFont.Size.ToString(CultureInfo.InvariantCulture) & "pt"
                 If aFont.Bold Then MyBase.Style.Item("font-weight") = "700" Else MyBase.Style.Remove("font-weight")
                 If aFont.Italic Then MyBase.Style.Item("font-style") = "italic" Else MyBase.Style.Remove("font-style")
                 If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline" Else MyBase.Style.Remove("text-decoration")
                 ' Strikeout is applied after underline, so a font with both ends up with
                 ' line-through only.
                 If aFont.Strikeout Then MyBase.Style.Item("text-decoration") = "line-through"
+                aFont.Dispose()
             End Set
         End Property
 
@@ -383,7 +384,7 @@ Namespace CustomControlsWeb
                     MyBase.Enabled = True
                     ' CType below requires EntityBindingSource.Current to be a
                     ' CustomSubEntityGallanex. Anything else, or no binding source, throws, and
-                    ' this empty Catch swallows it without logging.
+                    ' the Catch below logs it.
                     Try
 
 
@@ -429,7 +430,8 @@ Namespace CustomControlsWeb
                                 Me.Enabled = False
                         End Select
 
-                    Catch
+                    Catch exInner As Exception
+                        LogError.Write(exInner, "ACTUsersDropDown:RefreshUI")
                     End Try
                 End If
 
@@ -779,12 +781,13 @@ Namespace CustomControlsWeb
                 aFont = cvt.ConvertFromString(Nothing, CultureInfo.CurrentUICulture, Value)
                 ViewState("Font") = Value
                 MyBase.Style.Item("font-family") = aFont.Name
-                MyBase.Style.Item("font-size") = aFont.Size.ToString & "pt"
+                MyBase.Style.Item("font-size") = aFont.Size.ToString(CultureInfo.InvariantCulture) & "pt"
                 If aFont.Bold Then MyBase.Style.Item("font-weight") = "700" Else MyBase.Style.Remove("font-weight")
                 If aFont.Italic Then MyBase.Style.Item("font-style") = "italic" Else MyBase.Style.Remove("font-style")
                 If aFont.Underline Then MyBase.Style.Item("text-decoration") = "underline" Else MyBase.Style.Remove("text-decoration")
                 ' As in ACTUsersDropDown, strikeout overrides underline when both are set.
                 If aFont.Strikeout Then MyBase.Style.Item("text-decoration") = "line-through"
+                aFont.Dispose()
             End Set
         End Property
     End Class
