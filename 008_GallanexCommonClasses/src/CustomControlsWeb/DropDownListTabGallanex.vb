@@ -75,7 +75,7 @@ Public Class DropDownListTabGallanex
                 Dim converter As TypeConverter = TypeDescriptor.GetConverter(GetType(Font))
                 newFont = converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, Value)
                 Style("font-family") = newFont.Name
-                Style("font-size") = newFont.Size.ToString & "pt"
+                Style("font-size") = newFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
                 ' Each style flag is written or removed, so a later plain font drops the weight,
                 ' italics or decoration of an earlier one.
                 If newFont.Bold = True Then
@@ -98,6 +98,7 @@ Public Class DropDownListTabGallanex
                     Style("text-decoration") = (Style("text-decoration") & " line-through").Trim
                 End If
                 ViewState("Font") = Value
+                newFont.Dispose()
 
             End Set
         End Property
