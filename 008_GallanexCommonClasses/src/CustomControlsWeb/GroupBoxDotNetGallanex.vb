@@ -123,6 +123,7 @@ Public Class GroupBoxDotNetGallanex
                 Me.Style.Item("text-decoration") = "line-through"
             End If
             Me.ViewState("Font") = Value
+            newfont.Dispose()
 
         End Set
     End Property
