@@ -159,8 +159,14 @@ Namespace CustomControlsWeb
 
 #Region " Methods "
         ''' <summary>
-        ''' Declaring this constructor removes the implicit parameterless one, so the label can only
-        ''' be created with its text.
+        ''' Creates the label with no text, as the page parser and the designer require.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        ''' <summary>
+        ''' Creates the label with its text.
         ''' </summary>
         Public Sub New(ByVal text As String)
             Me.Text = text
