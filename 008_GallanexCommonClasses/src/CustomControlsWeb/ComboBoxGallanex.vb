@@ -97,9 +97,8 @@ Public Class ComboBoxGallanex
             ' must match that culture, as in "Arial, 9pt, style=Bold".
             oFont = CType(converter.ConvertFromString(Nothing, System.Globalization.CultureInfo.CurrentUICulture, value), Font)
             Style("font-family") = oFont.Name
-            ' The size is written in points, so 9.75 becomes "9.75pt". ToString uses the current
-            ' culture, so a comma-decimal culture gives "9,75pt".
-            Style("font-size") = oFont.Size.ToString & "pt"
+            ' The size is written in points with the invariant culture, so 9.75 becomes "9.75pt".
+            Style("font-size") = oFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt"
             ' A later font without bold or italic removes an earlier weight or style.
             If oFont.Bold Then Style("font-weight") = "700" Else Style.Remove("font-weight")
             If oFont.Italic Then Style("font-style") = "italic" Else Style.Remove("font-style")
