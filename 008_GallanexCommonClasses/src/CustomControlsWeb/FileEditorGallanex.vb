@@ -44,14 +44,14 @@ Namespace CustomControlsWeb
         <Browsable(False)> _
         Public Property Size() As String
             Get
-                Return Me.Style("Height") & ", " & Me.Style("Width")
+                Return Me.Style("Width") & ", " & Me.Style("Height")
             End Get
             Set(ByVal Value As String)
                 ' Value is "width, height": "120, 40" gives Width "120px" and Height "40px". Value
                 ' must contain a comma; without one, Height takes the whole string and the Width
                 ' line throws ArgumentOutOfRangeException, leaving Height already changed.
-                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim() + "px"
-                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")) + "px"
+                Me.Style("Height") = Value.Substring(Value.IndexOf(",") + 1).Trim().Replace("px", "") + "px"
+                Me.Style("Width") = Value.Substring(0, Value.IndexOf(",")).Trim().Replace("px", "") + "px"
             End Set
         End Property
         <Browsable(False)> _
@@ -80,7 +80,7 @@ Namespace CustomControlsWeb
 
                 Me.Style("font-family") = DrawingFont.Name
                 ' Size is in points, so 9 becomes "9pt".
-                Me.Style("font-size") = DrawingFont.Size.ToString() + "pt"
+                Me.Style("font-size") = DrawingFont.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) + "pt"
                 ' Entries the new font lacks are removed. Assigning a non-bold font after a bold
                 ' one clears font-weight, and the same holds for italic and the text
                 ' decorations.
@@ -205,8 +205,9 @@ Namespace CustomControlsWeb
                 Return _EntityBindingSource
             End Get
             Set(ByVal value As Windows.Forms.BindingSource)
-                ' The field is replaced before the handler calls below, so they act on the new
-                ' source.
+                ' The old source loses its handler before the field is replaced; the handler
+                ' calls below act on the new source.
+                If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 _EntityBindingSource = value
                 If Not value Is Nothing Then
                     ' Removing before adding keeps exactly one subscription when the same source
@@ -467,7 +468,7 @@ Namespace CustomControlsWeb
             Me.components = New System.ComponentModel.Container()
             Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PictureBoxGallanex))
             Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-            CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+            If TypeOf Me Is System.ComponentModel.ISupportInitialize Then CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
             '
             'ImageList1
             '
@@ -478,7 +479,7 @@ Namespace CustomControlsWeb
             Me.ImageList1.Images.SetKeyName(2, "Paste.bmp")
             Me.ImageList1.Images.SetKeyName(3, "Aquire.bmp")
             Me.ImageList1.Images.SetKeyName(4, "OpenParent.bmp")
-            CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+            If TypeOf Me Is System.ComponentModel.ISupportInitialize Then CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
 
         End Sub
 
@@ -606,9 +607,8 @@ Namespace CustomControlsWeb
                 Return Me.RichTextBox1.Text
             End Get
             Set(ByVal Value As String)
-                ' In VB, an empty string compares equal to Nothing. Assigning "" therefore leaves
-                ' the current text in place rather than clearing it.
-                If Value = Nothing Then Exit Property
+                ' Assigning Nothing leaves the current text in place; assigning "" clears it.
+                If Value Is Nothing Then Exit Property
                 Me.RichTextBox1.Text = Value  ' (Load in the components of a TextASC (ASCII) from a (string). 
             End Set
         End Property
