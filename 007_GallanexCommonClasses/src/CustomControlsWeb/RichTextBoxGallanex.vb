@@ -393,9 +393,8 @@ Partial Public Class RichTextBoxGallanex
             Return Me.RichTextBox1.Text
         End Get
         Set(ByVal value As String)
-            ' VB treats Nothing and "" as equal for strings, so both leave the current text
-            ' untouched. An empty string cannot clear the box through this property.
-            If value = Nothing Then
+            ' Nothing leaves the current text untouched; an empty string clears the box.
+            If value Is Nothing Then
             Else
                 Me.RichTextBox1.Text = value
             End If
