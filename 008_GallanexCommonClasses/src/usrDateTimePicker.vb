@@ -147,7 +147,7 @@ Public Class usrDateTimePicker
 						' From 31 to 365 days, months are whole 30-day blocks and days are the remainder
 						' after them. For example, 40 days gives "+1m 10d".
 						Me.txtAge.Text = "+" & Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))).ToString & "m " & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
-					Else
+					ElseIf Not Me.pnlTime.Visible Then
 						Me.txtAge.Text = "+" & (iDiffDay - (Convert.ToInt32(System.Math.Floor((CDbl(iDiffDay) / 30))) * 30)).ToString & "d"
 					End If
 				Else
