@@ -357,6 +357,7 @@ Public Class usrDateTimePickerRange
                 End If
             Else
                 'must be a task
+                StartDateTime = dtPickerStartTime.Value + StartDateTime.TimeOfDay
             End If
             UpdateDuration()
         Catch ex As Exception
