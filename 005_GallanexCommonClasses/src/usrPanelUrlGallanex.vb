@@ -13,11 +13,11 @@ Public Class usrPanelUrlGallanex
     Dim _PanelHelpPageID As String = "?pageid="
     Dim _PanelTitleHover As String = String.Empty
     Dim _PanelTooltip As String = String.Empty
-    Dim _PanelTitle As String = String.Empty
+    Dim _PanelTitle As String = "Panel Title"
     Dim _PanelShowTitle As Boolean = True
     Dim _PanelHotTrack As Boolean = False
-    Dim _PanelShowHelp As Boolean = False
-    Dim _PanelShowVideo As Boolean = False
+    Dim _PanelShowHelp As Boolean = True
+    Dim _PanelShowVideo As Boolean = True
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
@@ -81,7 +81,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute(False)>
+    <System.ComponentModel.DefaultValueAttribute(True)>
     Public Property PanelShowHelp() As Boolean
         Get
             Return Me._PanelShowHelp
@@ -95,7 +95,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute(False)>
+    <System.ComponentModel.DefaultValueAttribute(True)>
     Public Property PanelShowVideo() As Boolean
         Get
             Return Me._PanelShowVideo
@@ -136,7 +136,7 @@ Public Class usrPanelUrlGallanex
 
     <System.ComponentModel.Category("Custom")>
     <System.ComponentModel.Browsable(True)>
-    <System.ComponentModel.DefaultValueAttribute("")>
+    <System.ComponentModel.DefaultValueAttribute("Panel Title")>
     Public Property PanelTitle() As String
         Get
             Return Me._PanelTitle
