@@ -914,6 +914,7 @@ Public Class usrSubEntityItemEditGallanex
                     LogError.Write(ex, ex.Message)
                 End If
             Catch ex As Exception
+                LogError.Write(ex, "ToolKitDesigner")
             Finally
                 oDesigner.Dispose()
             End Try
@@ -1109,7 +1110,7 @@ Public Class usrSubEntityItemEditGallanex
                             MathField = Nothing
                             MathField = GetMathResults(dRow, mathFormula)
                             If Not MathField Is Nothing Then
-                                bSendToCFMGridList = UpdateMathFieldResults(dRow, MathField, iCalc)
+                                If UpdateMathFieldResults(dRow, MathField, iCalc) Then bSendToCFMGridList = True
                             End If
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & vbCr & vbCr & "Formula   :    " & dRow("Formula").ToString & vbCr & vbCr & "Expression:    " & mathFormula, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1157,7 +1158,7 @@ Public Class usrSubEntityItemEditGallanex
                 If eActField.Alias <> Nothing Then
                     FilterFieldName = eActField.Alias.ToUpper
                 Else
-                    FilterFieldName = eActField.Name
+                    FilterFieldName = eActField.Name.ToUpper
                 End If
 
                 If oDSMathFunctions Is Nothing Then
@@ -1181,7 +1182,7 @@ Public Class usrSubEntityItemEditGallanex
                         Dim FilterFieldDescriptor As CustomEntityFieldDescriptor = Nothing
                         If Not FilterField Is Nothing Then
                             'first check if the filter override is active
-                            If FilterField <> "[]" Then
+                            If FilterField <> "[]" AndAlso FilterField <> String.Empty Then
                                 FilterFieldRequired = FilterField.Substring(FilterField.IndexOf("[") + 1, (FilterField.IndexOf("]") - FilterField.IndexOf("[") - 1))
                                 FilterFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(FilterFieldRequired, _EntityManager)
                                 If Not FilterFieldDescriptor Is Nothing Then
@@ -1419,7 +1420,7 @@ Public Class usrSubEntityItemEditGallanex
                                     MathField = Nothing
                                     MathField = GetMathResults(dRow, mathFormula)
                                     If Not MathField Is Nothing Then
-                                        bSendToCFMGridList = UpdateMathFieldResults(dRow, MathField, iCalc)
+                                        If UpdateMathFieldResults(dRow, MathField, iCalc) Then bSendToCFMGridList = True
                                     End If
                                 Catch ex As Exception
                                     MessageBox.Show("Error in formula." & vbCr & vbCr & "Formula   :    " & dRow("Formula").ToString & vbCr & vbCr & "Expression:    " & mathFormula, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1622,6 +1623,7 @@ Public Class usrSubEntityItemEditGallanex
 
         Catch ex As System.Exception
             LogError.Write(ex, "UpdateMathFieldResults")
+            Return False
         End Try
         Return True
 
@@ -1643,7 +1645,7 @@ Public Class usrSubEntityItemEditGallanex
                 MathResults = Compiler.CompileAndRunCode(txtexpression, FindForm)
             Else
                 formula = New Bestcode.MathParser.MathParser
-                txtexpression = txtexpression.Replace("X", "*")
+                txtexpression = System.Text.RegularExpressions.Regex.Replace(txtexpression, "(?<![A-Z_])X(?![A-Z_])", "*")
                 formula.Expression = txtexpression
                 formula.OptimizationOn = True
                 MathResults = formula.Value.ToString()
