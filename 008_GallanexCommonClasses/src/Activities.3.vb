@@ -320,12 +320,12 @@ Partial Public Class Activities
                 ActivityFilterArray.Add(IsPrivateComparisonCriteria)
             End If
 
-            ' With bOnlyShowTimeless set, rows whose IsTimeless equals "1" are excluded by this
+            ' With bOnlyShowTimeless set, only rows whose IsTimeless equals "1" pass this
             ' criterion.
             If (bOnlyShowTimeless) Then
                 ' Setup the Timeless
                 Dim availableTimeLessCriteria As ActivityComparisonFilterCriteria
-                availableTimeLessCriteria = New ActivityComparisonFilterCriteria(ActivityIsTimelessFieldDescriptor, ComparisonFilterCriteria.Operation.NotEqualTo, "1")
+                availableTimeLessCriteria = New ActivityComparisonFilterCriteria(ActivityIsTimelessFieldDescriptor, ComparisonFilterCriteria.Operation.EqualTo, "1")
                 ActivityFilterArray.Add(availableTimeLessCriteria)
             End If
 
@@ -348,10 +348,10 @@ Partial Public Class Activities
             ReDim ActivityFilterCrtieria(ActivityFilterArray.Count - 1)
             ActivityFilterArray.CopyTo(ActivityFilterCrtieria)
 
-            ' Returns Nothing, not an empty list, when no activity types or no priorities are
-            ' selected, even though the filter array above has already been built. Callers must
-            ' check for Nothing before iterating.
-            If (TypeGuids.Length = 0) Or (PriorityGuids.Length = 0) Or (TypeGuids.Length = 0) Then
+            ' Returns Nothing, not an empty list, when an empty activity type, priority or user
+            ' list is passed, even though the filter array above has already been built. Callers
+            ' must check for Nothing before iterating.
+            If (TypeGuids IsNot Nothing AndAlso TypeGuids.Length = 0) Or (PriorityGuids IsNot Nothing AndAlso PriorityGuids.Length = 0) Or (UserGuids IsNot Nothing AndAlso UserGuids.Length = 0) Then
                 Return Nothing
             End If
 
