@@ -240,12 +240,10 @@ Partial Public Class Activities
             Dim aCriteria(Criterias.Count - 1) As IActivityFilterCriteria
             Criterias.CopyTo(aCriteria)
 
-            ' An empty type or priority array returns Nothing instead of a list. So does an empty
-            ' user array that is not Nothing, while a Nothing user array just drops the owner
-            ' filter. TypeGuids and PriorityGuids are read for Length here, so they must not be
-            ' Nothing. When the DataSet overload finds no enabled rows it passes empty arrays, and
-            ' this check is where that case ends.
-            If TypeGuids.Length = 0 Or PriorityGuids.Length = 0 Or (UserGuids IsNot Nothing AndAlso UserGuids.Length = 0) Then
+            ' An empty type, priority or user array returns Nothing instead of a list, while a
+            ' Nothing array just drops its filter. When the DataSet overload finds no enabled rows
+            ' it passes empty arrays, and this check is where that case ends.
+            If (TypeGuids IsNot Nothing AndAlso TypeGuids.Length = 0) Or (PriorityGuids IsNot Nothing AndAlso PriorityGuids.Length = 0) Or (UserGuids IsNot Nothing AndAlso UserGuids.Length = 0) Then
                 Return Nothing
             End If
 
