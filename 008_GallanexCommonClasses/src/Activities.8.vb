@@ -53,7 +53,7 @@ Partial Public Class Activities
             Dim cCom As CompanyList
             Dim cGroups As GroupList
             Dim cOpps As OpportunityList
-            Dim ProjectSubEntityClone As CustomSubEntityGallanex
+            Dim ProjectSubEntityClone As CustomSubEntityGallanex = ProjectSubEntity
             Dim ParentEntityName As String
             Dim ParentEntityID As String
             Dim sFieldValue As String
@@ -78,7 +78,7 @@ Partial Public Class Activities
             Dim cDescriptor As ActivityFieldDescriptor = Nothing
             Dim cEntDescriptor As CustomEntityFieldDescriptor = Nothing
             ' Edits are buffered on cRow between BeginEdit and EndEdit. An exception that reaches
-            ' the outer handler leaves before EndEdit.
+            ' the outer handler ends the edit there too, keeping the cells filled before it.
             cRow.BeginEdit()
             ' The contact, company, group and opportunity lists are locals. Each is filled on
             ' first use and then shared by every later column of the same row, so it is fetched at
@@ -816,6 +816,15 @@ Partial Public Class Activities
                                                 Case ACTData.ACTTableName.TBL_HISTORY
                                                     cace = cEntities(0).GetOpportunities(Nothing)
                                                 Case ACTData.ACTTableName.TBL_ACTIVITY
+                                                    If cDescriptor.ACTFieldType = Database.FieldDataType.MEMO_RTF Then
+                                                        If Not cDescriptor.GetValue(CurrentActivity) Is Nothing Then
+                                                            cRow(GridExcolumn.DataMember) = RTF.ConvertRTFtoTXT(cDescriptor.GetValue(CurrentActivity), RTFTextBox)
+                                                        End If
+                                                    ElseIf cDescriptor.ACTFieldType <> Database.FieldDataType.GIF Then
+                                                        If Not cDescriptor.GetValue(CurrentActivity) Is Nothing Then
+                                                            cRow(GridExcolumn.DataMember) = cDescriptor.GetValue(CurrentActivity)
+                                                        End If
+                                                    End If
                                                 Case Else
                                                     cOpps = ProjectSubEntityClone.GetOpportunities(Nothing)
                                             End Select
@@ -905,7 +914,7 @@ Partial Public Class Activities
                             If TypeOf GridExcolumn.Tag Is CustomEntityFieldDescriptor Then
                                 cEntDescriptor = GridExcolumn.Tag
                             Else
-                                cEntDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(GridExcolumn.DataMember, ProjectEntityManager)
+                                cEntDescriptor = CustomSubEntity.GetFieldDescriptorByANYString(GridExcolumn.DataMember, EntityManagerActivityEntended)
                                 GridExcolumn.Tag = cEntDescriptor
                             End If
                             If ActivityEntendedSubEntity Is Nothing Then ctempstring = ""
@@ -923,7 +932,7 @@ Partial Public Class Activities
                                 End Select
 
                             Else
-                                If GridExcolumn.DataMember.ToUpper = sTableName.ToUpper & " " & sTableName.ToUpper & "ID" Then
+                                If GridExcolumn.DataMember.ToUpper = EntityManagerActivityEntended.ManagedEntity.Name.ToUpper & " " & EntityManagerActivityEntended.ManagedEntity.Name.ToUpper & "ID" Then
                                     cRow(GridExcolumn.DataMember) = ActivityEntendedSubEntity.ID.ToString
                                 End If
                             End If
@@ -1017,9 +1026,11 @@ Partial Public Class Activities
                                                     cRow(GridExcolumn.DataMember) = RTF.ConvertRTFtoTXT(cPEDesc.GetValue(PESubEntity), RTFTextBox)
                                                 End If
                                             Case Else
-                                                ' Unlike the picture and rich-text cases, the value
-                                                ' is assigned without a Nothing check.
-                                                cRow(GridExcolumn.DataMember) = cPEDesc.GetValue(PESubEntity)
+                                                ' As in the picture and rich-text cases, a Nothing
+                                                ' value leaves the cell untouched.
+                                                If Not cPEDesc.GetValue(PESubEntity) Is Nothing Then
+                                                    cRow(GridExcolumn.DataMember) = cPEDesc.GetValue(PESubEntity)
+                                                End If
                                         End Select
                                     End If
                                 End If
@@ -1033,6 +1044,10 @@ Partial Public Class Activities
             cRow.EndEdit()
 
         Catch ex As Exception
+            Try
+                If Not cRow Is Nothing Then cRow.EndEdit()
+            Catch
+            End Try
             Gallanex.Common.Utilities.LogError.Write(ex, "PopulateGridExRow")
         End Try
     End Sub
