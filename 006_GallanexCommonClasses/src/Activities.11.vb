@@ -41,7 +41,7 @@ Partial Public Class Activities
                 ProjectName = ProjectEntityManager.ManagedEntity.Name
             End If
 
-            Dim oBaseEntity As CustomSubEntityGallanex = Nothing
+            Dim oBaseEntity As CustomSubEntityGallanex = ProjectSubEntity
 
             ' These lists are loaded the first time a column needs them and then reused for
             ' every later column of this row. They are built again on the next call, so one
@@ -1028,6 +1028,15 @@ Partial Public Class Activities
                                                 Case ACTData.ACTTableName.TBL_HISTORY
                                                     oActivityList = Histories(0).GetOpportunities(Nothing)
                                                 Case ACTData.ACTTableName.TBL_ACTIVITY
+                                                    If oActivityFieldDescriptor.ACTFieldType = Database.FieldDataType.Memo Then
+                                                        If Not oActivityFieldDescriptor.GetValue(CurrentActivity) Is Nothing Then
+                                                            cRow(cColumn.DataMember) = RTF.ConvertMEMOtoASC(CStr(oActivityFieldDescriptor.GetValue(CurrentActivity)), RTFTextBox)
+                                                        End If
+                                                    ElseIf oActivityFieldDescriptor.ACTFieldType <> Database.FieldDataType.Image Then
+                                                        If Not oActivityFieldDescriptor.GetValue(CurrentActivity) Is Nothing Then
+                                                            cRow(cColumn.DataMember) = oActivityFieldDescriptor.GetValue(CurrentActivity)
+                                                        End If
+                                                    End If
                                                 Case Else
                                                     oOpportunityList = oBaseEntity.GetOpportunities()
                                             End Select
@@ -1168,7 +1177,7 @@ Partial Public Class Activities
                                 End Select
 
                             Else
-                                If cColumn.DataMember.ToUpper = ProjectName.ToUpper() & " " & ProjectName.ToUpper() & "ID" Then
+                                If cColumn.DataMember.ToUpper = EntityManagerActivityEntended.ManagedEntity.Name.ToUpper() & " " & EntityManagerActivityEntended.ManagedEntity.Name.ToUpper() & "ID" Then
                                     cRow(cColumn.DataMember) = ActivityEntendedSubEntity.ID.ToString()
 
                                 End If
@@ -1289,9 +1298,11 @@ Partial Public Class Activities
                                                             cRow(cColumn.DataMember) = field
                                                         End If
                                                     Case Else
-                                                        ' Unlike the memo path, this writes the value
-                                                        ' without a Nothing check.
-                                                        cRow(cColumn.DataMember) = oExtendedFieldDescriptor.GetValue(oExtenedProjectSubEntity)
+                                                        ' As in the memo path, a Nothing value leaves the
+                                                        ' cell untouched.
+                                                        If Not oExtendedFieldDescriptor.GetValue(oExtenedProjectSubEntity) Is Nothing Then
+                                                            cRow(cColumn.DataMember) = oExtendedFieldDescriptor.GetValue(oExtenedProjectSubEntity)
+                                                        End If
 
                                                 End Select
 
@@ -1307,13 +1318,17 @@ Partial Public Class Activities
                 End If
 
             Next
-            ' EndEdit commits the edits made since BeginEdit. It is skipped when an exception
-            ' reaches the outer handler.
+            ' EndEdit commits the edits made since BeginEdit. When an exception reaches the
+            ' outer handler, the edit is ended there, keeping the cells filled before it.
             cRow.EndEdit()
 
         Catch ex As Exception
             ' This catches anything the per-branch handlers did not, including errors before
             ' the loop. It logs under a name separate from the per-column tags.
+            Try
+                If Not cRow Is Nothing Then cRow.EndEdit()
+            Catch
+            End Try
             LogError.Write(ex, "PopulateGridExRow")
 
         End Try
