@@ -48,7 +48,7 @@ Partial Public Class Activities
             Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.CHAR, "ACTIVITY", "Organizer", "Organizer", "Organizer", False)
             Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.ORIGINAL_TIME, "ACTIVITY", "OriginalTime", "OriginalTime", "OriginalTime", False)
             Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.NUMERIC_IDENTITY, "ACTIVITY", "PrioritySortId", "PrioritySortId", "PrioritySortId", False)
-            Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.TEXT, "ACTIVITY", "Private", "Private", "Private", lVisible)
+            Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.BOOLEAN, "ACTIVITY", "Private", "Private", "Private", lVisible)
             Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.CHAR, "ACTIVITY", "Resources", "Resources", "Resources", False)
             Call Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, Act.Framework.Database.FieldDataType.BOOLEAN, "ACTIVITY", "Recurring", "Recurring", "Recurring", lVisible)
             ' The field name is "Recurringspec" in that exact casing, while the caption is the
