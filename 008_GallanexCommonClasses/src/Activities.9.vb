@@ -273,7 +273,7 @@ Partial Public Class Activities
                                     ElseIf cContactField.ACTFieldType = DataType.Number Then
                                         Try
                                             If cRow.Table.Columns(cColumn.DataMember) Is Nothing = True Then
-                                                Dim cNewColumn As New DataColumn(cColumn.DataMember, Type.GetType("System.DateTime"))
+                                                Dim cNewColumn As New DataColumn(cColumn.DataMember, Type.GetType("System.Decimal"))
                                                 cRow.Table.Columns.Add(cNewColumn)
                                             End If
                                             cRow(cColumn.DataMember) = cContactField.GetValue(cContact)
