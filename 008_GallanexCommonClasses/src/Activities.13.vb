@@ -222,8 +222,10 @@ Partial Public Class Activities
                                     Try
                                         If CustomField.ACTFieldType = FieldDataType.RichText Then
                                             ' Rich text here is converted with a new RichTextBox,
-                                            ' not the one passed in.
-                                            Return RTF.ConvertRTFtoTXT(CustomField.GetValue(ActivityExtended), New RichTextBox)
+                                            ' not the one passed in, and disposed after use.
+                                            Using ExtendedTextbox As New RichTextBox
+                                                Return RTF.ConvertRTFtoTXT(CustomField.GetValue(ActivityExtended), ExtendedTextbox)
+                                            End Using
                                         Else
                                             ' The field value is an Object and becomes the
                                             ' returned String by implicit conversion.
