@@ -188,11 +188,11 @@ Partial Public Class Activities
 
                 Case FieldDataType.Double
                     Try
-                        iTempValue = CType(Field.GetValue(CurrentActivity), Integer)
-                        If iTempValue = Nothing Then
+                        Dim dblValue As Double = CDbl(Field.GetValue(CurrentActivity))
+                        If dblValue = 0 Then
                             sTableValue = ""
                         Else
-                            sTableValue = iTempValue.ToString("d")
+                            sTableValue = dblValue.ToString()
                         End If
 
                     Catch ex As Exception
