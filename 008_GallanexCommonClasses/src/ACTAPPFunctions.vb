@@ -289,7 +289,7 @@ Public Class ACTAPPFunctions
                                             MenuToolTip, _
                                             Nothing, urn, ico, _
                                 IIf(MenuText = String.Empty, _
-                                        Act.UI.Core.CommandBarControl.ItemDisplayStyle.Text, Act.UI.Core.CommandBarControl.ItemDisplayStyle.Image), HasSeperator)
+                                        Act.UI.Core.CommandBarControl.ItemDisplayStyle.Image, Act.UI.Core.CommandBarControl.ItemDisplayStyle.Text), HasSeperator)
                 Catch ex As Exception
                     Exit Sub
                 End Try
@@ -632,7 +632,7 @@ Public Class ACTAPPFunctions
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(urn).ToolTip = ButtonText
             Dim Blah As New Object
             If Not FindControl("NavBar", ACTAPP) Is Nothing Then
-                Blah = FindControl("NavBar", ACTAPP).ExpandedPanel.SubItems.Item(NavBarurn)
+                Blah = CType(FindControl("NavBar", ACTAPP), Object).ExpandedPanel.SubItems.Item(NavBarurn)
             End If
 
             ' If no "NavBar" control is found, Blah is still a bare Object and this line
@@ -651,7 +651,7 @@ Public Class ACTAPPFunctions
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(urn).ToolTip = ButtonText
             Dim Blah As New Object
             If Not FindControl("NavBar", ACTAPP) Is Nothing Then
-                Blah = FindControl("NavBar", ACTAPP).ExpandedPanel.SubItems.Item(NavBarurn)
+                Blah = CType(FindControl("NavBar", ACTAPP), Object).ExpandedPanel.SubItems.Item(NavBarurn)
             End If
 
             If cIcon Is Nothing = False Then
@@ -750,7 +750,7 @@ Public Class ACTAPPFunctions
                 Exit Sub
             End If
 
-            Dim ACT_BTN As New Act.UI.Core.CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap16)
+            Dim ACT_BTN As New Act.UI.Core.CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap32, smBitMap16)
             ACT_BTN.DisplayStyle = DisplayStyle
             If Position = -1 Then
                 'position will stay the same
@@ -821,9 +821,9 @@ Public Class ACTAPPFunctions
                 Exit Sub
             End If
 
-            Dim ACTANDBTN As New Act.UI.Core.CommandBarButton("Details", "Details", Nothing, sURNDetail, smBitMap16, smBitMap16)
-            Dim ACTORBTN As New Act.UI.Core.CommandBarButton("Split", "Split", Nothing, sURNSplit, smBitMap16, smBitMap16)
-            Dim ACTDELETEBTN As New Act.UI.Core.CommandBarButton("List", "List", Nothing, sURNList, smBitMap16, smBitMap16)
+            Dim ACTANDBTN As New Act.UI.Core.CommandBarButton("Details", "Details", Nothing, sURNDetail, smBitMap32, smBitMap16)
+            Dim ACTORBTN As New Act.UI.Core.CommandBarButton("Split", "Split", Nothing, sURNSplit, smBitMap32, smBitMap16)
+            Dim ACTDELETEBTN As New Act.UI.Core.CommandBarButton("List", "List", Nothing, sURNList, smBitMap32, smBitMap16)
 
             ACTANDBTN.DisplayStyle = Act.UI.Core.CommandBarControl.ItemDisplayStyle.Image
             ACTORBTN.DisplayStyle = Act.UI.Core.CommandBarControl.ItemDisplayStyle.Image
