@@ -1060,7 +1060,7 @@ Public Class ACTAPPFunctions
                     Exit Sub
                 End If
 
-                Dim objCMDBarBtn As CommandBarButton = New CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap16, smBitMap16)
+                Dim objCMDBarBtn As CommandBarButton = New CommandBarButton(MenuText, ToolTipText, Nothing, sURN, smBitMap32, smBitMap16)
                 objCMDBarBtn.DisplayStyle = DisplayStyle
 
 
@@ -1119,9 +1119,9 @@ Public Class ACTAPPFunctions
                 End If
 
 
-                Dim objCMDBarBtnDetail As CommandBarButton = New CommandBarButton("Details", "Details", Nothing, sURNCoreDetails, smBitMap16, smBitMap16)
-                Dim objCMDBarBtnSplit As CommandBarButton = New CommandBarButton("Split", "Split", Nothing, sURNCoreSplit, smBitMap16, smBitMap16)
-                Dim objCMDBarBtnList As CommandBarButton = New CommandBarButton("List", "List", Nothing, sURNCoreList, smBitMap16, smBitMap16)
+                Dim objCMDBarBtnDetail As CommandBarButton = New CommandBarButton("Details", "Details", Nothing, sURNCoreDetails, smBitMap32, smBitMap16)
+                Dim objCMDBarBtnSplit As CommandBarButton = New CommandBarButton("Split", "Split", Nothing, sURNCoreSplit, smBitMap32, smBitMap16)
+                Dim objCMDBarBtnList As CommandBarButton = New CommandBarButton("List", "List", Nothing, sURNCoreList, smBitMap32, smBitMap16)
                 objCMDBarBtnDetail.DisplayStyle = CommandBarControl.ItemDisplayStyle.ImageInMenu
                 objCMDBarBtnSplit.DisplayStyle = CommandBarControl.ItemDisplayStyle.ImageInMenu
                 objCMDBarBtnList.DisplayStyle = CommandBarControl.ItemDisplayStyle.ImageInMenu
