@@ -77,7 +77,7 @@ Public Class Companies
             Dim aAllContacts As ContactList = HostFramework.Contacts.GetContacts(Nothing)
 
             '   over allocate the number of array entries
-            Dim aReverseLookupKeys(aAllContacts.Count - (aCompanyKeys.Length - 1)) As Guid
+            Dim aReverseLookupKeys(aAllContacts.Count) As Guid
             Dim ReverseLookupCount As Integer = 0
 
             For Each ct As Contact In aAllContacts
@@ -149,7 +149,7 @@ Public Class Companies
             Dim aAllOpportunities As OpportunityList = HostFramework.Opportunities.GetOpportunities(Nothing)
 
             '   over allocate the number of array entries
-            Dim aReverseLookupKeys(aAllOpportunities.Count - (aCompanyKeys.Length - 1)) As Guid
+            Dim aReverseLookupKeys(aAllOpportunities.Count) As Guid
             Dim ReverseLookupCount As Integer = 0
 
             For Each opp As Opportunity In aAllOpportunities
