@@ -318,10 +318,10 @@ Public Class Contacts
                     drDataRow = dtDataTable.NewRow
                     drDataRow.Item("CONTACT CONTACTID") = oContact.ID
                     For Each oGridExColumn In GridEX.RootTable.Columns
-                        If oGridExColumn.Visible = True Then
-                            ' Every visible column must carry a Tag with a GetValue(Contact)
-                            ' member, called late bound. A visible column whose Tag is Nothing
-                            ' fails here for the whole table.
+                        If oGridExColumn.Visible = True AndAlso Not TypeOf oGridExColumn.Tag Is String Then
+                            ' Every visible column without a string Tag must carry a Tag with a
+                            ' GetValue(Contact) member, called late bound. A visible column whose
+                            ' Tag is Nothing fails here for the whole table.
                             Dim oValue As Object = oGridExColumn.Tag.GetValue(oContact)
                             If oValue Is Nothing = False Then
                                 ' Only visible columns are filled. Hidden columns, and columns
@@ -718,14 +718,14 @@ Public Class Contacts
                                             ' The picture is written as BMP bytes so the row holds
                                             ' a byte array, not an Image object.
                                             cField.GetValue(Contact).Save(oPhotoStream, System.Drawing.Imaging.ImageFormat.Bmp)
-                                            cRow.Item(TablePrefix & cField.Alias) = oPhotoStream.GetBuffer
+                                            cRow.Item(TablePrefix & cField.Alias) = oPhotoStream.ToArray
                                         End Using
                                     End If
                                 Else
                                     If Not cRow.Table.Columns(TablePrefix & cField.DisplayName) Is Nothing Then
                                         Using oPhotoStream As New MemoryStream
                                             cField.GetValue(Contact).Save(oPhotoStream, System.Drawing.Imaging.ImageFormat.Bmp)
-                                            cRow.Item(TablePrefix & cField.DisplayName) = oPhotoStream.GetBuffer
+                                            cRow.Item(TablePrefix & cField.DisplayName) = oPhotoStream.ToArray
                                         End Using
                                     End If
                                 End If
@@ -948,6 +948,7 @@ Public Class Contacts
             Dim bBooleanValue As Boolean = False
 
             Dim sDateFormat As String
+            Dim oDecValue As Decimal = Nothing
 
             Select Case cContactFieldDescriptor.ACTFieldType
                 Case Act.Framework.Database.FieldDataType.AnnualEvent
@@ -1034,30 +1035,30 @@ Public Class Contacts
                     End If
 
                 Case Act.Framework.Database.FieldDataType.Percent
-                    oIntValue = cContactFieldDescriptor.GetValue(cContact)
-                    ' An Integer compared with Nothing compares with zero. A stored 0 therefore
+                    oDecValue = cContactFieldDescriptor.GetValue(cContact)
+                    ' A Decimal compared with Nothing compares with zero. A stored 0 therefore
                     ' yields an empty string, and the caller's placeholder is returned.
-                    If oIntValue = Nothing = True Then
+                    If oDecValue = Nothing = True Then
                         sReturnValue = ""
                     Else
-                        sReturnValue = oIntValue.ToString
+                        sReturnValue = oDecValue.ToString
                     End If
 
                 Case Act.Framework.Database.FieldDataType.Currency
-                    oIntValue = cContactFieldDescriptor.GetValue(cContact)
-                    If oIntValue = Nothing = True Then
+                    oDecValue = cContactFieldDescriptor.GetValue(cContact)
+                    If oDecValue = Nothing = True Then
                         sReturnValue = ""
                     Else
                         ' The "c" format uses the current culture's currency symbol and decimals.
-                        sReturnValue = oIntValue.ToString("c")
+                        sReturnValue = oDecValue.ToString("c")
                     End If
 
                 Case Act.Framework.Database.FieldDataType.Decimal
-                    oIntValue = cContactFieldDescriptor.GetValue(cContact)
-                    If oIntValue = Nothing = True Then
+                    oDecValue = cContactFieldDescriptor.GetValue(cContact)
+                    If oDecValue = Nothing = True Then
                         sReturnValue = ""
                     Else
-                        sReturnValue = oIntValue.ToString("d")
+                        sReturnValue = oDecValue.ToString
                     End If
 
                 Case Act.Framework.Database.FieldDataType.Number
@@ -1177,7 +1178,7 @@ Public Class Contacts
                 Case Act.Framework.Database.FieldDataType.Character, Act.Framework.Database.FieldDataType.InitialCaps, Act.Framework.Database.FieldDataType.Lowercase, Act.Framework.Database.FieldDataType.Uppercase
                     oTextValue = cContactFieldDescriptor.GetValue(cContact)
                     If oTextValue = Nothing Then
-                        sReturnValue = """String.Empty"""
+                        sReturnValue = "String.Empty"
                     Else
                         sReturnValue = """" & oTextValue & """"
                     End If
@@ -1430,7 +1431,7 @@ Public Class Contacts
     ''' </summary>
     Public Shared Function GetContactFieldDescriptorByDisplayName(ByVal HostFramework As ActFramework, ByVal sDisplayName As String) As Act.Framework.Contacts.ContactFieldDescriptor
         For Each cFD As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors()
-            If sDisplayName.ToUpper = cFD.DisplayName.ToUpper Then
+            If Not cFD.DisplayName Is Nothing AndAlso sDisplayName.ToUpper = cFD.DisplayName.ToUpper Then
                 Return cFD
             End If
         Next
@@ -1631,8 +1632,8 @@ Public Class Contacts
     End Sub
     Public Shared Sub AddColumnsForDefaultLayoutPicker(ByVal HostFramework As ActFramework, ByVal GridEx As Janus.Windows.GridEX.GridEX, ByVal lVisible As Boolean)
         Try
-            Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.DateTime, "CONTACT", "COMPANY", "COMPANY", "Company", lVisible)
-            Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.DateTime, "CONTACT", "CONTACT", "Contact", "Contact", lVisible)
+            Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.Character, "CONTACT", "COMPANY", "COMPANY", "Company", lVisible)
+            Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, FieldDataType.Character, "CONTACT", "CONTACT", "Contact", "Contact", lVisible)
 
         Catch ex As Exception
             Throw ex
