@@ -691,7 +691,7 @@ NoResultExit:
                     dr = dt.NewRow()
                     dr("CONTACT CONTACTID") = m.ID
                     For Each lColumn In GridEX.RootTable.Columns
-                        If lColumn.Visible = True Then
+                        If lColumn.Visible = True AndAlso Not TypeOf lColumn.Tag Is String Then
                             Dim s = lColumn.Tag.GetValue(m)
                             If s IsNot Nothing Then
                                 dr(lColumn.DataMember) = s

@@ -482,7 +482,7 @@ Partial Public Class Contacts
                                             ' which needs Option Strict Off. The image is stored
                                             ' as a BMP byte array.
                                             cField.GetValue(Contact).Save(ms, ImageFormat.Bmp)
-                                            cRow.Item(TablePrefix & cField.Alias) = ms.GetBuffer
+                                            cRow.Item(TablePrefix & cField.Alias) = ms.ToArray
 
                                         End Using
 
@@ -493,7 +493,7 @@ Partial Public Class Contacts
                                         Using ms As Object = New MemoryStream()
 
                                             cField.GetValue(Contact).Save(ms, ImageFormat.Bmp)
-                                            cRow.Item(TablePrefix & cField.DisplayName) = ms.GetBuffer
+                                            cRow.Item(TablePrefix & cField.DisplayName) = ms.ToArray
 
                                         End Using
 

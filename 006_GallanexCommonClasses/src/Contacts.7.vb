@@ -263,13 +263,13 @@ Partial Public Class Contacts
                        End If
 
                    Case Act.Framework.Database.FieldDataType.Money
-                       iTemp = afd.GetValue(cContact)
-                       If iTemp = Nothing OrElse iTemp = 0 Then
+                       dTemp = afd.GetValue(cContact)
+                       If dTemp = Nothing OrElse dTemp = 0 Then
                            oResult = ""
                        Else
                            ' "c" uses the current culture's currency format. In en-US, 1500
                            ' becomes "$1,500.00".
-                           oResult = iTemp.ToString("c")
+                           oResult = dTemp.ToString("c")
                        End If
 
                    Case Act.Framework.Database.FieldDataType.Float
@@ -408,7 +408,7 @@ Partial Public Class Contacts
                    Act.Framework.Database.FieldDataType.HyperLink
                        sValue = afd.GetValue(cContact)
                        If sValue = Nothing Then
-                           oResult = """String.Empty"""
+                           oResult = "String.Empty"
                        Else
                            oResult = """" & sValue & """"
                        End If

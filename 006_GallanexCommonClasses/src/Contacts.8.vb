@@ -140,7 +140,7 @@ Partial Public Class Contacts
         Dim oFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
 
         For Each oFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors
-            If sDisplayName.ToUpper = oFieldDescriptor.DisplayName.ToUpper Then Return oFieldDescriptor
+            If Not oFieldDescriptor.DisplayName Is Nothing AndAlso sDisplayName.ToUpper = oFieldDescriptor.DisplayName.ToUpper Then Return oFieldDescriptor
         Next
         Return Nothing
     End Function
