@@ -314,7 +314,7 @@ Namespace CustomControls
                         oContactlist = EntityBindingSource.Current.GetContacts(Nothing)
                         ' A Nothing list leaves the view unchanged. With more than one linked
                         ' contact the list view opens and the first contact becomes current.
-                        If oContactlist Is Nothing Then
+                        If oContactlist Is Nothing OrElse oContactlist.Count = 0 Then
                             Exit Sub
                         ElseIf oContactlist.Count = 1 Then
                             'Directly Open the contact if one record has been linked
@@ -332,7 +332,7 @@ Namespace CustomControls
                         oGrouplist = EntityBindingSource.Current.GetGroups(Nothing)
                         ' A Nothing list leaves the view unchanged. With more than one linked
                         ' group the list view opens and the first group becomes current.
-                        If oGrouplist Is Nothing Then
+                        If oGrouplist Is Nothing OrElse oGrouplist.Count = 0 Then
                             Exit Sub
                         ElseIf oGrouplist.Count = 1 Then
                             'Directly Open the group if one record has been linked
@@ -350,7 +350,7 @@ Namespace CustomControls
                         oOpportunitylist = EntityBindingSource.Current.GetOpportunities(Nothing)
                         ' A Nothing list leaves the view unchanged. With more than one linked
                         ' opportunity the list view opens and the first one becomes current.
-                        If oOpportunitylist Is Nothing Then
+                        If oOpportunitylist Is Nothing OrElse oOpportunitylist.Count = 0 Then
                             Exit Sub
                         ElseIf oOpportunitylist.Count = 1 Then
                             'Directly Open the opportunity if one record has been linked
@@ -551,7 +551,7 @@ Namespace CustomControls
 
                 Dim bNewPicker As Boolean = True
                 If bNewPicker Then
-                    Dim frmEntity As New frmEntityPicker(HostApplication, HostFramework, ACTTableName.CustomEntity, ACTTable, Nothing, False, HostApplicationType.None)
+                    Using frmEntity As New frmEntityPicker(HostApplication, HostFramework, ACTTableName.CustomEntity, ACTTable, Nothing, False, HostApplicationType.None)
                     Dim DR As DialogResult = frmEntity.ShowDialog()
 
                     If DR = DialogResult.OK Then
@@ -566,6 +566,7 @@ Namespace CustomControls
                         MessageBox.Show("Not implemented at this time.", My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                     End If
+                    End Using
                 Else
                     Dim SelectEntityAndSubItemForm As New frmSelectEntityAndSubItem(HostApplication, HostFramework, PreferencesNetwork, ACTTable)
                     If SelectEntityAndSubItemForm.ShowDialog(HostApplication) = System.Windows.Forms.DialogResult.OK Then
