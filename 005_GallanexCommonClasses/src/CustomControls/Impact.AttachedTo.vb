@@ -117,7 +117,7 @@ Public Class AttachedTo
                         Dim colContacts As Act.Framework.Contacts.ContactList = Nothing
                         colContacts = EntityBindingSource.Current.GetContacts(Nothing)
 
-                        If colContacts IsNot Nothing Then
+                        If colContacts IsNot Nothing AndAlso colContacts.Count > 0 Then
                             ' A single linked contact is made current and opened directly.
                             ' Otherwise the contact list view is shown.
                             If colContacts.Count = 1 Then
@@ -135,7 +135,7 @@ Public Class AttachedTo
 
                         Dim colGroups As Act.Framework.Groups.GroupList = Nothing
                         colGroups = EntityBindingSource.Current.GetGroups(Nothing)
-                        If colGroups IsNot Nothing Then
+                        If colGroups IsNot Nothing AndAlso colGroups.Count > 0 Then
                             If colGroups.Count = 1 Then
                                 HostApplication.ApplicationState.CurrentGroup = colGroups.Item(0)
                                 ACTAPPFunctions.ShowGroup(HostApplication, colGroups.Item(0))
@@ -149,7 +149,7 @@ Public Class AttachedTo
                     Case "Opportunity"
                         Dim colOpportunity As Act.Framework.Opportunities.OpportunityList = Nothing
                         colOpportunity = EntityBindingSource.Current.GetOpportunities(Nothing)
-                        If colOpportunity IsNot Nothing Then
+                        If colOpportunity IsNot Nothing AndAlso colOpportunity.Count > 0 Then
                             If colOpportunity.Count = 1 Then
                                 HostApplication.ApplicationState.CurrentOpportunity = colOpportunity.Item(0)
                                 ACTAPPFunctions.ShowOpportunity(HostApplication, colOpportunity.Item(0))
@@ -334,7 +334,7 @@ Public Class AttachedTo
 
 
             ' The picker lists records of the custom table named by ACTTable.
-            Dim form As New Gallanex.Common.Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, ACTTable, Nothing, False, Gallanex.Common.Utilities.GallanexEnumorators.HostApplicationType.ACTApplication)
+            Using form As New Gallanex.Common.Views.frmEntityPicker(HostApplication, HostFramework, ACTData.ACTTableName.TBL_CUSTOM, ACTTable, Nothing, False, Gallanex.Common.Utilities.GallanexEnumorators.HostApplicationType.ACTApplication)
             Dim result As DialogResult = form.ShowDialog(HostApplication)
 
             If result = DialogResult.OK Then
@@ -347,6 +347,7 @@ Public Class AttachedTo
             ElseIf result = DialogResult.Abort Then
                 MessageBox.Show("Not implemented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            End Using
 
             Cursor.Current = cur
 
