@@ -31,6 +31,9 @@ Namespace CustomControls
         Friend UsrViewTaskList As UsrViewTaskList = Nothing
         ' Automation - Hook Into The MessageBus - For Clearing Fields
         Friend Shared ACTHooks As New LocalACTHook
+        ' Number of instances currently using the shared hook, and whether this instance is one.
+        Private Shared ACTHooksUsers As Integer = 0
+        Private _ACTHooksInUse As Boolean = False
         '' Item to add
         Private _BillIncements As Decimal
         ''' <summary>
@@ -487,14 +490,13 @@ Namespace CustomControls
 #Region "UI Closing / Opening"
         Private Sub frmSubEntityItemEditGallanexClose(ByVal sender As Object, ByVal e As EventArgs)
 
-            Removehandlers()
-            AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
-
             ' Make sure this control is on the entity open
             If TypeOf Me.ParentForm Is frmSubEntityItemEditGallanex Then
-                ' FormOpen is cleared only when the closing form edits the same entity as this
-                ' control. The comparison ignores case.
+                ' The handlers are removed and FormOpen cleared only when the closing form edits
+                ' the same entity as this control. The comparison ignores case.
                 If CType(sender, frmSubEntityItemEditGallanex).GetEntityName().ToUpper = EntityManager.ManagedEntity.Name.ToUpper Then
+                    Removehandlers()
+                    AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
                     FormOpen = False
                 End If
             End If
@@ -1133,11 +1135,13 @@ Namespace CustomControls
                                             End If
                                             ' The ValueChanged handler copies the box's value into
                                             ' _BillIncements.
+                                            RemoveHandler Field.ValueChanged, AddressOf Activity_txtBillIncements_ValueChanged
                                             AddHandler Field.ValueChanged, AddressOf Activity_txtBillIncements_ValueChanged
                                             Dim frm As Form = CType(dsrActivity, Form)
 
                                             ' When the dialog hides, Activity_VisibleChanged
                                             ' empties the box.
+                                            RemoveHandler frm.VisibleChanged, AddressOf Activity_VisibleChanged
                                             AddHandler frm.VisibleChanged, AddressOf Activity_VisibleChanged
 
                                             ' Set Burn Rate
@@ -1236,7 +1240,13 @@ Namespace CustomControls
 
                 ' ACTHooks is Shared, so Install and Uninstall act on the one hook used by every
                 ' instance of this control.
-                ACTHooks.Install()
+                If Not _ACTHooksInUse Then
+                    _ACTHooksInUse = True
+                    ACTHooksUsers += 1
+                    If ACTHooksUsers = 1 Then
+                        ACTHooks.Install()
+                    End If
+                End If
 
                 ' Activity Add
                 AddHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
@@ -1272,9 +1282,14 @@ Namespace CustomControls
                 If _EntityBindingSource Is Nothing = False Then
                     RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
                 End If
-                ' Uninstalling here also stops window activation events for other instances until
-                ' some instance calls Addhandlers again.
-                ACTHooks.Uninstall()
+                ' The shared hook is uninstalled only when no other instance still uses it.
+                If _ACTHooksInUse Then
+                    _ACTHooksInUse = False
+                    ACTHooksUsers -= 1
+                    If ACTHooksUsers = 0 Then
+                        ACTHooks.Uninstall()
+                    End If
+                End If
 
                 ' Activity Add
                 RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
