@@ -29,6 +29,9 @@ Partial Public Class AttachedToActivity
     ''' Shared, so every instance of this control uses one hook object.
     ''' </summary>
     Friend Shared ACTHooks As New LocalACTHook
+    ' Number of instances currently using the shared hook, and whether this instance is one.
+    Private Shared ACTHooksUsers As Integer = 0
+    Private _ACTHooksInUse As Boolean = False
 
 #End Region ' Declarations
 
@@ -80,16 +83,12 @@ Partial Public Class AttachedToActivity
 
     Private Sub frmSubEntityItemEditGallanexClose(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        ' Remove hooks.
-        Me.Removehandlers()
-
-        ' Add the Open handler.
-        AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf Me.frmSubEntityItemEditGallanexOpen
-
-        ' Hooks are removed on every close, but the flag is cleared only when the closing form
-        ' edits this control's entity, compared without regard to case.
+        ' Hooks are removed (the Open handler stays) and the flag cleared only when the closing
+        ' form edits this control's entity, compared without regard to case.
         If TypeOf Me.ParentForm Is frmSubEntityItemEditGallanex Then
             If CType(sender, frmSubEntityItemEditGallanex).GetEntityName.ToUpper = EntityManager.ManagedEntity.Name.ToUpper Then
+                Me.Removehandlers()
+                AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf Me.frmSubEntityItemEditGallanexOpen
                 FormOpen = False
             End If
         End If

@@ -428,8 +428,10 @@ Partial Public Class AttachedToActivity
 
 
                                             End If   'If Gallanex_txtBillIncements is nothing then
+                                            RemoveHandler Gallanex_txtBillIncements.ValueChanged, AddressOf Activity_txtBillIncements_ValueChanged
                                             AddHandler Gallanex_txtBillIncements.ValueChanged, AddressOf Activity_txtBillIncements_ValueChanged
                                             Dim frm As Form = CType(wTest, Form)
+                                            RemoveHandler frm.VisibleChanged, AddressOf Activity_VisibleChanged
                                             AddHandler frm.VisibleChanged, AddressOf Activity_VisibleChanged
                                             'For Act 2013 we need to do this via reflection as we can no longer reference Act.ui.sql
 
@@ -501,7 +503,11 @@ Partial Public Class AttachedToActivity
         AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexClose, AddressOf frmSubEntityItemEditGallanexClose
         AddHandler frmSubEntityItemEditGallanex.frmSubEntityItemEditGallanexOpen, AddressOf frmSubEntityItemEditGallanexOpen
 
-        ACTHooks.Install()
+        If Not _ACTHooksInUse Then
+            _ACTHooksInUse = True
+            ACTHooksUsers += 1
+            If ACTHooksUsers = 1 Then ACTHooks.Install()
+        End If
         AddHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
 
         AddHandler HostFramework.Activities.CreateActivityComplete, AddressOf ACTAPP_CreateActivityComplete
@@ -518,7 +524,12 @@ Partial Public Class AttachedToActivity
 
     Private Sub Removehandlers()
         If Not _EntityBindingSource Is Nothing Then RemoveHandler _EntityBindingSource.CurrentItemChanged, AddressOf EntityChanged
-        ACTHooks.Uninstall()
+        ' The shared hook is uninstalled only when no other instance still uses it.
+        If _ACTHooksInUse Then
+            _ACTHooksInUse = False
+            ACTHooksUsers -= 1
+            If ACTHooksUsers = 0 Then ACTHooks.Uninstall()
+        End If
         RemoveHandler ACTHooks.WindowActivated, AddressOf ACTWindowActivated
 
 
