@@ -241,7 +241,7 @@ Namespace CustomControls
                         Case GroupAddMode.AttactParentGroups
                             XGroups = Me.EntityBindingSource.Current.GetGroups(Nothing)
                         Case GroupAddMode.PickfromAllGroup
-                            XGroups = CustomSubEntity.GetGroupsFromPicker(Me.HostFramework, Me.EntityBindingSource.Current, "GROUP")
+                            XGroups = CustomSubEntity.GetGroupsFromPicker(Me.HostFramework, Nothing, "GROUP")
 
                         Case GroupAddMode.PickfromGroupAttached
                             XGroups = CustomSubEntity.GetGroupsFromPicker(Me.HostFramework, Me.EntityBindingSource.Current, "GROUP")
@@ -260,7 +260,7 @@ Namespace CustomControls
                         Case OpportunityAddMode.AttactParentOpportunities
                             XOpportunities = Me.EntityBindingSource.Current.GetOpportunities(Nothing)
                         Case OpportunityAddMode.PickfromAllOpportunity
-                            XOpportunities = CustomSubEntity.GetOpportunitiesFromPicker(Me.HostFramework, Me.EntityBindingSource.Current, "OPPORTUNITY")
+                            XOpportunities = CustomSubEntity.GetOpportunitiesFromPicker(Me.HostFramework, Nothing, "OPPORTUNITY")
 
                         Case OpportunityAddMode.PickfromOpportunitiesAttached
                             XOpportunities = CustomSubEntity.GetOpportunitiesFromPicker(Me.HostFramework, Me.EntityBindingSource.Current, "OPPORTUNITY")
