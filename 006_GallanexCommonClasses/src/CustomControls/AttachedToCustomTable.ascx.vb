@@ -121,9 +121,11 @@ Partial Public Class AttachedToCustomTable
                         mGroup = Nothing
                     Case GroupAddMode.AttactParentGroups
                         mGroup = EntityBindingSource.Current.GetGroups(Nothing)
-                    ' Both picker modes take the same path and pass the parent record to the
-                    ' picker.
-                    Case GroupAddMode.PickfromAllGroup, GroupAddMode.PickfromGroupAttached
+                    ' Only the attached mode passes the parent record, whose groups the picker
+                    ' starts with.
+                    Case GroupAddMode.PickfromAllGroup
+                        mGroup = Classes.CustomSubEntity.GetGroupsFromPicker(HostFramework, Nothing, "GROUP")
+                    Case GroupAddMode.PickfromGroupAttached
                         mGroup = Classes.CustomSubEntity.GetGroupsFromPicker(HostFramework, EntityBindingSource.Current, "GROUP")
                 End Select
                 Select Case OnNew_Opportunity
@@ -135,7 +137,9 @@ Partial Public Class AttachedToCustomTable
                         mOpportunity = Nothing
                     Case OpportunityAddMode.AttactParentOpportunities
                         mOpportunity = EntityBindingSource.Current.GetOpportunities(Nothing)
-                    Case OpportunityAddMode.PickfromAllOpportunity, OpportunityAddMode.PickfromOpportunitiesAttached
+                    Case OpportunityAddMode.PickfromAllOpportunity
+                        mOpportunity = Classes.CustomSubEntity.GetOpportunitiesFromPicker(HostFramework, Nothing, "OPPORTUNITY")
+                    Case OpportunityAddMode.PickfromOpportunitiesAttached
                         mOpportunity = Classes.CustomSubEntity.GetOpportunitiesFromPicker(HostFramework, EntityBindingSource.Current, "OPPORTUNITY")
                 End Select
             Else
