@@ -595,10 +595,11 @@ Namespace CustomControls
 
                 If ChildEntityList IsNot Nothing Then
 
-                    Dim mRichTextBox As New System.Windows.Forms.RichTextBox
+                    Using mRichTextBox As New System.Windows.Forms.RichTextBox
 
-                    RefreshEntityList(GridEX_CustomTables, Nothing, ChildEntityManager, oDSsubItems, ChildEntityList, mRichTextBox)
+                        RefreshEntityList(GridEX_CustomTables, Nothing, ChildEntityManager, oDSsubItems, ChildEntityList, mRichTextBox)
 
+                    End Using
 
                 End If
 
