@@ -26,7 +26,7 @@ Partial Public Class AttachedToCustomTable
             ExportFileName = Gallanex.Common.GridEx.GridExFunctions.ExportToExcelGridEXExporter(GridEX_CustomTables, ExportFileName)
             If System.IO.File.Exists(ExportFileName) = True Then
                 ' Excel is started through late-bound COM. Any failure here, including Excel not
-                ' being installed, ends in the "still open" message.
+                ' being installed, is logged and reported to the user.
                 Dim objExcel = CreateObject("Excel.Application")
                 objExcel.Workbooks.Open(ExportFileName)
                 objExcel.Visible = True
@@ -34,9 +34,15 @@ Partial Public Class AttachedToCustomTable
                 objExcel = Nothing
             End If
         Catch ex As Exception
-            Windows.Forms.MessageBox.Show(
-                "Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.",
-                "export", MessageBoxButtons.OK)
+            LogError.Write(ex, "Export2Excel")
+            If TypeOf ex Is IOException Then
+                Windows.Forms.MessageBox.Show(
+                    "Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.",
+                    "export", MessageBoxButtons.OK)
+            Else
+                Windows.Forms.MessageBox.Show("The export could not be completed: " & ex.Message,
+                    "export", MessageBoxButtons.OK)
+            End If
         End Try
     End Sub
 
