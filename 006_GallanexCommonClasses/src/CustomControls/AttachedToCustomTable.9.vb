@@ -209,8 +209,14 @@ Namespace CustomControls
                 End If
 
             Catch ex As Exception
-                ' Every failure in this block ends in this message, not only a locked file.
-                MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+                ' A locked file gives the "still open" message; any other failure is logged and
+                ' reported as it is.
+                LogError.Write(ex, "Export2Excel")
+                If TypeOf ex Is IOException Then
+                    MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+                Else
+                    MessageBox.Show("The export could not be completed: " & ex.Message, "export", MessageBoxButtons.OK)
+                End If
             End Try
         End Sub
 
