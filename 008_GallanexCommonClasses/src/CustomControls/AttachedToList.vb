@@ -1211,8 +1211,14 @@ Namespace CustomControls
                     m_app = Nothing
                 End If
             Catch ex As Exception
-                ' Any failure, including a missing Excel, shows this message.
-                MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+                ' Failures are logged. A file that cannot be written shows the still-open message,
+                ' and any other failure shows its own message.
+                LogError.Write(ex, "Export2Excel")
+                If TypeOf ex Is IOException Then
+                    MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+                Else
+                    MessageBox.Show(ex.Message, "export", MessageBoxButtons.OK)
+                End If
             End Try
         End Sub
 
