@@ -1438,7 +1438,7 @@ Public Class AttachedToList
 
             ' Every export writes to the same file in the user's Documents folder, replacing the
             ' previous export. If that file is still open in Excel, the write fails and the catch
-            ' shows its message; any other failure shows the same message.
+            ' shows its message; any other failure is logged and shows its own message.
             Dim fname As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\export.xls"
             ' The exporter returns the name it actually used, and only a file that exists is
             ' opened.
@@ -1452,7 +1452,12 @@ Public Class AttachedToList
                 xlApp = Nothing
             End If
         Catch ex As Exception
-            MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+            LogError.Write(ex, "Export2Excel")
+            If TypeOf ex Is System.IO.IOException Then
+                MessageBox.Show("Last export is still open in Microsoft.Office.Interop.Excel. Please close or use 'Save as...' to close.", "export", MessageBoxButtons.OK)
+            Else
+                MessageBox.Show(ex.Message, "export", MessageBoxButtons.OK)
+            End If
         End Try
     End Sub
 
