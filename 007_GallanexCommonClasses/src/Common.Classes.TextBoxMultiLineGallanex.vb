@@ -401,10 +401,10 @@ Namespace CustomControls
 			End Get
 			Set(ByVal value As Boolean)
 				_isEnabled = value
-				' A False value reads the parent's back colour, so the control must already have a
-				' parent or this throws.
+				' A False value reads the parent's back colour, or the inherited default when there is
+				' no parent yet.
 				If Not value Then
-					Me.BackColor = Me.Parent.BackColor
+					If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
 				Else
 					Me.BackColor = Color.White
 				End If

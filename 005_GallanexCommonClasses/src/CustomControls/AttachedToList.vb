@@ -389,10 +389,10 @@ Public Class AttachedToList
         End Get
         Set(ByVal value As Boolean)
             _isEnabled = value
-            ' A disabled control takes its parent's back color, so Parent must be set before this
-            ' property changes.
+            ' A disabled control takes its parent's back color, or the inherited default when there
+            ' is no Parent yet.
             If Not value = True Then
-                Me.BackColor = Parent.BackColor
+                If Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

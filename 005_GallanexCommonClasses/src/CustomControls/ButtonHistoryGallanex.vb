@@ -162,10 +162,10 @@ Namespace CustomControls
             Set(ByVal value As Boolean)
                 Me._isEnabled = value
 
-                ' The disabled look borrows the parent's background, so Parent must not be Nothing
-                ' when this is set to False. Enabling always forces white.
+                ' The disabled look borrows the parent's background, or the inherited default when
+                ' Parent is Nothing. Enabling always forces white.
                 If Not value Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = System.Drawing.Color.White
                 End If

@@ -64,10 +64,10 @@ Namespace CustomControls
                 _isEnabled = value
                 '(* Set background color based on enable state *)
                 If value = False Then
-                    ' Turning the button off copies the parent's back colour, so the button must
-                    ' already sit on a parent. Turning it on always sets white, whatever colour
-                    ' was there before.
-                    Me.BackColor = Me.Parent.BackColor
+                    ' Turning the button off copies the parent's back colour, or the inherited
+                    ' default before the button sits on a parent. Turning it on always sets white,
+                    ' whatever colour was there before.
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If

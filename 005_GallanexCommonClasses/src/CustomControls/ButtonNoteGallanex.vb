@@ -96,9 +96,9 @@ Public Class ButtonNoteGallanex
         Set(ByVal value As Boolean)
             _isEnabled = value
             If Not value Then
-                ' Disabling copies the parent's color, so Parent must be set before assigning
-                ' False.
-                Me.BackColor = MyBase.Parent.BackColor
+                ' Disabling copies the parent's color, or the inherited default when there is no
+                ' Parent yet.
+                If MyBase.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = MyBase.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

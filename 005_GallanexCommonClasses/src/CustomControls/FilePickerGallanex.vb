@@ -282,12 +282,12 @@ Namespace CustomControls
             End Get
             Set(ByVal value As Boolean)
                 _isEnabled = value
-                ' Disabling takes the parent's back color, so the control must already be on a
-                ' parent before isEnabled is set to False.
+                ' Disabling takes the parent's back color, or the inherited default when the control
+                ' is not yet on a parent.
                 If value = True Then
                     Me.BackColor = Color.White
                 Else
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 End If
                 Me.Invalidate()
             End Set

@@ -322,10 +322,10 @@ Namespace CustomControls
             End Get
             Set(value As Boolean)
                 _isEnabled = value
-                ' This only recolours the control and does not change Enabled. Setting False needs
-                ' a Parent, or reading Parent.BackColor throws.
+                ' This only recolours the control and does not change Enabled. Setting False takes
+                ' Parent.BackColor, or the inherited default when there is no Parent yet.
                 If value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If

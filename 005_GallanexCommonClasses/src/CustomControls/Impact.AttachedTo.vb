@@ -820,9 +820,9 @@ Public Class AttachedTo
         Set(ByVal Value As Boolean)
             _isEnabled = Value
             If Value = False Then
-                ' Needs a parent control when disabling, because the parent's background colour is
-                ' copied.
-                Me.BackColor = Me.Parent.BackColor
+                ' Disabling copies the parent's background colour, or the inherited default when
+                ' there is no parent control yet.
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

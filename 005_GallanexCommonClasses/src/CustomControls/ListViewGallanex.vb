@@ -126,8 +126,8 @@ Namespace CustomControls
     End Property
 
     ''' <summary>
-    ''' Parent must be set before this is turned off, because its BackColor is copied. Turning it on
-    ''' always forces white.
+    ''' Turning this off copies the Parent's BackColor, or the inherited default when there is no
+    ''' Parent yet. Turning it on always forces white.
     ''' </summary>
     <System.ComponentModel.Browsable(False)> _
     Public Property isEnabled() As Boolean
@@ -137,7 +137,7 @@ Namespace CustomControls
         Set(ByVal value As Boolean)
             _isEnabled = value
             If Not value Then
-                BackColor = Parent.BackColor
+                If Parent Is Nothing Then ResetBackColor() Else BackColor = Parent.BackColor
             Else
                 BackColor = Color.White
             End If

@@ -389,10 +389,10 @@ Public Class CheckedListBoxGallanex
         Set(value As Boolean)
             _isEnabled = value
 
-            ' Reads Parent.BackColor, so setting this to False needs the control to be placed on a
-            ' parent first.
+            ' Reads Parent.BackColor, or the inherited default when the control is not yet placed on
+            ' a parent.
             If Not value Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

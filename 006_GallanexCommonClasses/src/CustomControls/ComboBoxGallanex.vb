@@ -716,10 +716,10 @@ Public Class ComboBoxGallanex
         End Get
         Set(value As Boolean)
             ' This changes only the background colour and never the Enabled property. Setting it
-            ' to False needs a Parent, whose colour is copied.
+            ' to False copies the Parent's colour, or the inherited default when there is none yet.
             _isEnabled = value
             If value = False Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

@@ -1206,8 +1206,8 @@ Public Class LinkContactFields
             'Control colors when control is disabled.
             If value = False Then
                 ' Only colours change here, and Enabled is left as it is. The disabled colour is
-                ' taken from the parent, so a parent must exist.
-                Me.BackColor = Me.Parent.BackColor
+                ' taken from the parent, or the inherited default when there is no parent yet.
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

@@ -219,10 +219,10 @@ Namespace CustomControls
             Set(value As Boolean)
                 _isEnabled = value
 
-                ' Only the colour changes; Enabled is not touched. Setting False needs Parent to
-                ' be set, because the parent's back colour is copied.
+                ' Only the colour changes; Enabled is not touched. Setting False copies the
+                ' parent's back colour, or the inherited default when Parent is not set yet.
                 If value = False Then
-                    BackColor = Parent.BackColor
+                    If Parent Is Nothing Then ResetBackColor() Else BackColor = Parent.BackColor
                 Else
                     BackColor = Color.White
                 End If
@@ -481,7 +481,7 @@ Namespace CustomControls
                 _isEnabled = value
 
                 If value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If

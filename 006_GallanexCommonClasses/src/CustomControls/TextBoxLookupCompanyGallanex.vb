@@ -505,10 +505,10 @@ Namespace CustomControls
             End Get
             Set(value As Boolean)
                 Me._isEnabled = value
-                ' Setting this to False takes the parent's back colour, so a Parent must exist at
-                ' that point. Setting it to True always gives white.
+                ' Setting this to False takes the parent's back colour, or the inherited default
+                ' when there is no Parent yet. Setting it to True always gives white.
                 If value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = System.Drawing.Color.White
                 End If

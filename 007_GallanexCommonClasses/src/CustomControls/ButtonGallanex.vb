@@ -316,10 +316,10 @@ Namespace CustomControls
 
                 'Invert control color if not enabled
                 If value = False Then
-                    ' Parent must already be set. On a control not yet added to a container,
-                    ' Parent is Nothing and this throws. Enabled is never changed here, so the
+                    ' On a control not yet added to a container, Parent is Nothing and the
+                    ' inherited default is used. Enabled is never changed here, so the
                     ' button still raises Click; only the colour and the marker change.
-                    Me.BackColor = Parent.BackColor
+                    If Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If
@@ -672,9 +672,9 @@ Namespace CustomControls
 
                 'Invert control color if not enabled
                 If value = False Then
-                    ' Parent must be set before this is assigned. Enabled is not changed, so Click
-                    ' still fires.
-                    Me.BackColor = Parent.BackColor
+                    ' Without a Parent yet, the inherited default is used. Enabled is not changed,
+                    ' so Click still fires.
+                    If Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Parent.BackColor
 
                 Else
                     Me.BackColor = Color.White

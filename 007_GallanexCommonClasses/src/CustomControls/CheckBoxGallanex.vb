@@ -274,8 +274,8 @@ Public Class CheckBoxGallanex
         Set(value As [Boolean])
             _isEnabled = value
             If value = False Then
-                ' Parent must already be set, or Parent.BackColor throws NullReferenceException.
-                Me.BackColor = Parent.BackColor
+                ' Takes Parent.BackColor, or the inherited default when there is no Parent yet.
+                If Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Parent.BackColor
             Else
                 Me.BackColor = System.Drawing.Color.White
             End If

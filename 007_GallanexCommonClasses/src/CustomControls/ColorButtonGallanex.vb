@@ -123,9 +123,9 @@ Public ReadOnly Property ACTPropertyName() As Object
         Set(ByVal value As Boolean)
             _isEnabled = value
             If value = False Then
-                ' The disabled look borrows the parent's back colour, so the control must already
-                ' sit in a parent.
-                Me.BackColor = Me.Parent.BackColor
+                ' The disabled look borrows the parent's back colour, or the inherited default
+                ' before the control sits in a parent.
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

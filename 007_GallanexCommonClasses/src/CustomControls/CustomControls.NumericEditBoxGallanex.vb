@@ -241,8 +241,8 @@ Namespace CustomControls
 #Region "Security"
       Dim _isEnabled As Boolean = True
       ''' <summary>
-      ''' Changes only the look, not Enabled. False copies the parent's back colour, so the control
-      ''' must already have a Parent. True forces white.
+      ''' Changes only the look, not Enabled. False copies the parent's back colour, or the inherited
+      ''' default when there is no Parent yet. True forces white.
       ''' </summary>
       <Browsable(False)>
       Property isEnabled() As Boolean
@@ -252,7 +252,7 @@ Namespace CustomControls
          Set(ByVal value As Boolean)
             _isEnabled = value
             If value = False Then
-               Me.BackColor = Me.Parent.BackColor
+               If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                Me.BackColor = Color.White
             End If

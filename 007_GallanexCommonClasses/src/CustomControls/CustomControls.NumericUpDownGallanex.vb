@@ -263,8 +263,8 @@ Namespace CustomControls
 #Region "Security"
       Dim _isEnabled As Boolean = True
       ''' <summary>
-      ''' Affects appearance only; Enabled is untouched. False needs a Parent, because the parent's
-      ''' back colour is copied. True forces white.
+      ''' Affects appearance only; Enabled is untouched. False copies the parent's back colour, or
+      ''' the inherited default when there is no Parent yet. True forces white.
       ''' </summary>
       <Browsable(False)>
       Property isEnabled() As Boolean
@@ -274,7 +274,7 @@ Namespace CustomControls
          Set(ByVal value As Boolean)
             _isEnabled = value
             If value = False Then
-               Me.BackColor = Me.Parent.BackColor
+               If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                Me.BackColor = Color.White
             End If

@@ -567,9 +567,9 @@ System.ComponentModel.Browsable(True)> _
         Set(ByVal value As Boolean)
             Me._isEnabled = value
             If Not value Then
-                ' A disabled look copies the parent's background color, so a Parent must exist
-                ' when this is set to False.
-                Me.BackColor = Me.Parent.BackColor
+                ' A disabled look copies the parent's background color, or resets to the default
+                ' when there is no Parent yet.
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Drawing.Color.White
 

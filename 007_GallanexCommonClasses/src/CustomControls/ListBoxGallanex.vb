@@ -103,7 +103,7 @@ Namespace CustomControls
             Set(ByVal value As Boolean)
                 _isEnabled = value
                 If value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If

@@ -297,10 +297,10 @@ Partial Public Class ACTUsersInvitationList
         Set(ByVal value As Boolean)
             _isEnabled = value
 
-            ' A disabled control takes its parent's background, so Parent must be set before this
-            ' is set to False.
+            ' A disabled control takes its parent's background, or the inherited default when there
+            ' is no Parent yet.
             If Not value Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

@@ -144,10 +144,10 @@ Public Class ButtonDynamicGallanex
         End Get
         Set(ByVal value As Boolean)
             _isEnabled = value
-            ' The disabled look copies the parent's back colour, so Parent must be set before
-            ' isEnabled is changed. The enabled look is always white.
+            ' The disabled look copies the parent's back colour, or the inherited default when
+            ' there is no Parent yet. The enabled look is always white.
             If Not value Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

@@ -121,10 +121,10 @@ Namespace CustomControls
             End Get
             Set(ByVal Value As Boolean)
                 _isEnabled = Value
-                ' When disabled, the button takes the parent's back color, so it must already be
-                ' on a parent when this is set to False.
+                ' When disabled, the button takes the parent's back color, or the inherited default
+                ' when it is not yet on a parent.
                 If Value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = Color.White
                 End If

@@ -95,10 +95,10 @@ Public Property ACTSecurity() As String
         End Get
         Set(ByVal value As Boolean)
             _isEnabled = value
-            ' Only the look changes: a disabled control takes its parent's back colour, and
-            ' Enabled is untouched. Needs a Parent when set to False.
+            ' Only the look changes: a disabled control takes its parent's back colour (the
+            ' inherited default before it has a Parent), and Enabled is untouched.
             If value = False Then
-                Me.BackColor = Me.Parent.BackColor
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Color.White
             End If

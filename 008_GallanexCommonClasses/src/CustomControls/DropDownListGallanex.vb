@@ -386,10 +386,10 @@ TypeConverter(GetType(ACTTableTypeConverterWithEntity)), _
             End Get
             Set(ByVal value As Boolean)
                 _isEnabled = value
-                ' A disabled control takes its parent's back color, so Parent must be set before
-                ' this is assigned.
+                ' A disabled control takes its parent's back color, or the inherited default when
+                ' there is no Parent yet.
                 If value = False Then
-                    Me.BackColor = Me.Parent.BackColor
+                    If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
                 Else
                     Me.BackColor = System.Drawing.Color.White
                 End If

@@ -386,8 +386,8 @@ Namespace CustomControls
                 If Value Then
                     BackColor = Color.White
                 Else
-                    ' Disabling reads Parent.BackColor, so the control must already have a parent.
-                    BackColor = Parent.BackColor
+                    ' Disabling reads Parent.BackColor, or the inherited default without a parent yet.
+                    If Parent Is Nothing Then ResetBackColor() Else BackColor = Parent.BackColor
                 End If
 
                 Invalidate()

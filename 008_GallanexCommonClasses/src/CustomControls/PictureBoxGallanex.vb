@@ -425,9 +425,9 @@ Partial Public Class PictureBoxGallanex
         Set(ByVal Value As Boolean)
             Me._isEnabled = Value
             If Not Value Then
-                ' Disabling requires a parent control. The disabled box takes the parent's colour
-                ' so it blends in, and the enabled box turns white.
-                Me.BackColor = Me.Parent.BackColor
+                ' The disabled box takes the parent's colour (the inherited default before it has
+                ' a parent) so it blends in, and the enabled box turns white.
+                If Me.Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Me.Parent.BackColor
             Else
                 Me.BackColor = Drawing.Color.White
             End If

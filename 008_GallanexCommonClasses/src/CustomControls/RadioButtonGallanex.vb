@@ -102,9 +102,9 @@ Public Class RadioButtonGallanex
         Set(ByVal value As Boolean)
             _isEnabled = value
             If value = False Then
-                ' Parent must be assigned before this is set to False. Setting it to True always
-                ' forces a white background.
-                BackColor = Parent.BackColor
+                ' Uses the Parent's background, or the inherited default when there is no Parent yet.
+                ' Setting it to True always forces a white background.
+                If Parent Is Nothing Then ResetBackColor() Else BackColor = Parent.BackColor
             Else
                 BackColor = Color.White
             End If

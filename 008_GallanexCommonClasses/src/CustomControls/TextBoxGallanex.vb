@@ -437,9 +437,9 @@ Namespace CustomControls
             Set(ByVal value As Boolean)
                 _isEnabled = value
                 If value = False Then
-                    ' Requires a parent, because the disabled look copies the parent's back
-                    ' colour.
-                    MyBase.BackColor = Me.Parent.BackColor
+                    ' The disabled look copies the parent's back colour, or the inherited
+                    ' default when there is no parent yet.
+                    If Me.Parent Is Nothing Then MyBase.ResetBackColor() Else MyBase.BackColor = Me.Parent.BackColor
                 Else
                     MyBase.BackColor = Color.White
                 End If

@@ -550,8 +550,8 @@ _Utilities.LogError.Write(ex, "GenerateIncrementalText")
         Set(ByVal value As Boolean)
             _isEnabled = value
             If (Not value) Then
-                ' Requires the control to have a Parent. Otherwise this throws.
-                Me.BackColor = Parent.BackColor
+                ' Takes the Parent's colour, or the inherited default when there is no Parent yet.
+                If Parent Is Nothing Then Me.ResetBackColor() Else Me.BackColor = Parent.BackColor
             Else
                 Me.BackColor = Drawing.Color.White
             End If
