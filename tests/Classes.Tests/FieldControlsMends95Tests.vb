@@ -72,6 +72,27 @@ Public Class FieldControlsMends95Tests
     End Sub
 
     ''' <summary>
+    ''' Field controls of other kinds disabled before they are placed on a form (as a form's code sets up its fields) take
+    ''' the background of the panel they are then placed on (disabling them threw NullReferenceException, as they had no
+    ''' parent yet).
+    ''' </summary>
+    <Fact>
+    Public Sub OtherFieldControlsDisabledBeforeTheyArePlacedTakeTheirPanelsBackground()
+        Dim Fields As Control() = {New CustomControls.CheckBoxGallanex(), New CustomControls.RadioButtonGallanex(), New CustomControls.ButtonActivityGallanex(), New CustomControls.ControlGallanex(), New CustomControls.PictureBoxGallanex()}
+
+        For Each Field As Object In Fields
+            Field.isEnabled = False
+        Next
+
+        Dim Panel As New Panel With {.BackColor = Color.LightYellow}
+        Panel.Controls.AddRange(Fields)
+        For Each Field As Object In Fields
+            Assert.False(Field.isEnabled)
+            Assert.Equal(Color.LightYellow.ToArgb(), Field.BackColor.ToArgb())
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A group box given the full clear button and no mini one (the designer writes them in this order) shows the full
     ''' "Clear" button (the mini setting shrank it to a 10-wide "x" and hid it).
     ''' </summary>
