@@ -73,16 +73,16 @@ Partial Public Class CustomSubEntity
     ''' Displays the entity form in edit mode and relative to a selected row from a grid.
     ''' </summary>
     Public Shared Function SubEntityItemEdit(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal EntityViewMode As GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As GallanexEnumorators.EntityTabMode, ByVal subentityitem As CustomSubEntityGallanex, ByVal parententityitem As CustomSubEntityGallanex, ByVal entitymanager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal ShowDialog As Boolean) As DialogResult
-        Return SubEntityItemEdit(HostApplication, HostFramework, EntityTabMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, String.Empty, ShowDialog)
+        Return SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, String.Empty, ShowDialog)
     End Function
 
     Public Shared Function SubEntityItemEdit(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal EntityViewMode As GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As GallanexEnumorators.EntityTabMode, ByVal subentityitem As CustomSubEntityGallanex, ByVal parententityitem As CustomSubEntityGallanex, ByVal entitymanager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal LayoutFileName As String) As DialogResult
         ' Always shown as a modal dialog.
-        Return SubEntityItemEdit(HostApplication, HostFramework, EntityTabMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, LayoutFileName, True)
+        Return SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, LayoutFileName, True)
     End Function
 
     Public Shared Function SubEntityItemEdit(ByVal HostApplication As Object, ByVal HostFramework As ActFramework, ByVal EntityViewMode As GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As GallanexEnumorators.EntityTabMode, ByVal subentityitem As CustomSubEntityGallanex, ByVal parententityitem As CustomSubEntityGallanex, ByVal entitymanager As CustomSubEntityManager(Of CustomSubEntityGallanex)) As DialogResult
-        Return SubEntityItemEdit(HostApplication, HostFramework, EntityTabMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, String.Empty, True)
+        Return SubEntityItemEdit(HostApplication, HostFramework, EntityViewMode, EntityTabMode, subentityitem, Nothing, parententityitem, entitymanager, String.Empty, True)
     End Function
 
 
