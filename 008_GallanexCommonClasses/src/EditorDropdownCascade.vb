@@ -239,6 +239,7 @@ Public Class EditorDropdownCascade
                     aryVisibleFields.Add(ddn)
                 Next
             End If
+            FillAvailableList()
             FillVisibleList()
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsSQL:PopulateListsVisible")
@@ -320,7 +321,7 @@ Public Class EditorDropdownCascade
                         End If
                 End Select
 
-                Dim f As frmSelectCustomField = New frmSelectCustomField(Me.HostFramework, dataType, Me.PanelCascadeGallanex.EntityName)
+                Using f As frmSelectCustomField = New frmSelectCustomField(Me.HostFramework, dataType, Me.PanelCascadeGallanex.EntityName)
 
                 If f.ShowDialog() = DialogResult.OK AndAlso f.GetFieldName <> String.Empty Then
                     ' The separator must match the one stripped in Remove and replaced in
@@ -344,6 +345,7 @@ Public Class EditorDropdownCascade
                         lbAvail.SelectedIndex = (lbAvail.Items.Count - 1)
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "frmSelectColumnsSQL:uiBtnAdd_Click")
