@@ -4,9 +4,9 @@ Public Class EditorQBMapping
     Inherits Gallanex.Common.Classes.CustomControls.FormGallanex
 
     ''' <summary>
-    ''' Only the OK and Cancel handlers change this flag, and it starts as False.
+    ''' Only the OK and Cancel handlers change this flag, and it starts as True.
     ''' </summary>
-    Public IsCanceled As Boolean = False
+    Public IsCanceled As Boolean = True
     Private Control As Object = Nothing
     Private CurrentValue As Object
     Private PropertyName As String
@@ -23,7 +23,7 @@ Public Class EditorQBMapping
         Try
             If Not cControl Is Nothing Then
                 If TypeOf (Control) Is CheckBox Then
-                    SetReadOnly(Control.AutoCheck)
+                    SetReadOnly(Not Control.AutoCheck)
                 Else
                     SetReadOnly(Control.ReadOnly)
                 End If
