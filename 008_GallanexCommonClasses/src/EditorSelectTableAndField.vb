@@ -199,8 +199,10 @@ Public Class EditorSelectTableAndField
                 ' When no picture exists, or loading it fails in any way, the embedded custom
                 ' table icon stays.
                 If File.Exists(sFilename) Then
-                    Using fs As New FileStream(sFilename, FileMode.Open)
-                        ItemImage = Bitmap.FromStream(fs)
+                    Using fs As New FileStream(sFilename, FileMode.Open, FileAccess.Read)
+                        Using img As Image = Image.FromStream(fs)
+                            ItemImage = New Bitmap(img)
+                        End Using
                     End Using
 
                     oDataRow.Item("Icon") = Images.ConvertBitmaptoIcon(ItemImage)
@@ -302,6 +304,9 @@ Public Class EditorSelectTableAndField
         cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.YesNo)
         cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.Url)
         cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.Uppercase)
+        cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.Calculated)
+        cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.Picture)
+        cboFieldTypes.Items.Add(Act.Framework.Database.FieldDataType.TinyInt)
 
         ' Raises SelectedIndexChanged and so runs RefreshList. The constructor's Select Case then
         ' replaces this selection.
