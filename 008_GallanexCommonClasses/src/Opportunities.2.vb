@@ -197,7 +197,8 @@ Partial Public Class Opportunities
             End If
 
 
-            ' Returns the first contact of the fetched list, whether or not the list was shown.
+            ' Returns the first contact of the fetched list, or Nothing when it is empty, whether
+            ' or not the list was shown.
             If cColl.Count = 0 Then Return Nothing
             Return cColl(0)
         Catch ex As Exception
