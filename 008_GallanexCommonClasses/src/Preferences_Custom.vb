@@ -80,7 +80,7 @@ Public Class Preferences_Custom
             If IO.Directory.Exists(_PreferenceFolderShared) Then
                 Return _PreferenceFolderShared & "Custom.ConfigV5.xml"
             Else
-                Return _PreferenceFolder & "Custom.ConfigV5.xml"
+                Return PreferenceFolder & "Custom.ConfigV5.xml"
             End If
         End Get
     End Property
@@ -226,6 +226,7 @@ Public Class Preferences_Custom
         Catch oErr As Exception
             ' After any failure this waits 3 s and retries the write once. The caller gets
             ' Nothing either way.
+            LogError.Write(oErr, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(3000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilename)
