@@ -61,7 +61,7 @@ Public Class Preferences_Dashboard
     End Property
     Public ReadOnly Property GridExConfigurationFilename() As String
         Get
-            Return Me.PreferenceFolderSharedChartLayouts & "\" & ComponentID & ".dtb"
+            Return Me.PreferenceFolderSharedGridExayouts & "\" & ComponentID & ".dtb"
         End Get
     End Property
     Public ReadOnly Property PreferenceFolderSharedGuageLayouts() As String
@@ -277,7 +277,8 @@ Public Class Preferences_Dashboard
             Return Value
         Catch oErr As Exception
             ' After any failure this waits 5 s and retries the write once. The caller gets Nothing
-            ' either way.
+            ' either way, since the failure may have come before the value was stored.
+            LogError.Write(oErr, "PreferencesDataSet:SetValue")
             System.Threading.Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
