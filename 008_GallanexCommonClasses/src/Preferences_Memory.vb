@@ -120,6 +120,7 @@ Public Class Preferences_Memory
                     '//Recreate.....
                     CreateConfigXMlFile()
                     '//get them config file
+                    .Reset()
                     .ReadXml(Me.AppConfigFilename)
                     Dim Pk(0) As DataColumn
                     Pk(0) = .Tables(0).Columns("PreferenceName")
