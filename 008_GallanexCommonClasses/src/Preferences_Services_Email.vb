@@ -350,7 +350,7 @@ Public Class Preferences_Services_Email
             oDataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If oDataRow Is Nothing Then
                 NewDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                NewDataRow("PreferenceName") = AttributeName
+                NewDataRow("PreferenceName") = AttributeName.Trim
                 NewDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(NewDataRow)
             Else
@@ -371,8 +371,12 @@ Public Class Preferences_Services_Email
             Return Value
 
         Catch ex As Exception
-            ' Retries the save once after five seconds. Nothing is returned even when this retry
-            ' succeeds, and only a second failure is logged.
+            If Not oDataSetConfig.Tables.Contains(ConfigTableName) Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return Nothing
+            End If
+            ' When the table is loaded, retries the save once after five seconds. Nothing is
+            ' returned even when this retry succeeds, and only a second failure is logged.
             Thread.Sleep(5000)
             Try
                 oDataSetConfig.WriteXml(Me.AppConfigFilename)
