@@ -364,7 +364,7 @@ Public Class Preferences_View
             row = Me.oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If row Is Nothing Then
                 Dim newRow As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow
-                newRow("PreferenceName") = AttributeName
+                newRow("PreferenceName") = AttributeName.Trim
                 newRow("PreferenceValue") = Value
                 Me.oDataSetConfig.Tables(0).Rows.Add(newRow)
                 Updated = True
