@@ -32,6 +32,7 @@ Public Class Users
                 End If
             Next
 
+            ReDim Preserve GuidList(nCounter - 1)
             Return HostFramework.Contacts.GetContactsByID(Nothing, GuidList)
 
         Catch ex As Exception
@@ -47,7 +48,7 @@ Public Class Users
     ''' </summary>
     Public Shared Function GetUsersAsContactList(ByVal HostFramework As ActFramework) As ContactList
         Try
-            Dim GuidList(HostFramework.Users.Users.Length) As Guid
+            Dim GuidList(HostFramework.Users.Users.Length - 1) As Guid
             Dim nCounter As Integer = 0
 
             For Each User As Act.Framework.Users.User In HostFramework.Users.Users
