@@ -127,6 +127,7 @@ Public Class frmDuplicateChild
             End If
         Catch ex As System.Exception
             LogError.Write(ex, "CheckTableName")
+            Return False
         End Try
         Return True
     End Function
@@ -269,7 +270,8 @@ Public Class frmDuplicateChild
             MessageBox.Show("Table duplicated. Your database has been updated.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return True
         Catch ex As Exception
-            LogError.Write(ex, "SaveView")
+            LogError.Write(ex, "CreateNewTable")
+            MessageBox.Show("The table could not be duplicated.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
         Return False
     End Function
