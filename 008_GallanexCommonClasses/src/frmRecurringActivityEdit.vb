@@ -15,8 +15,10 @@ Public Class frmRecurringActivityEdit
             Return mApplyToAll
         End Get
         Set(ByVal value As Boolean)
-            ' Only stores the flag; radio buttons keep their state.
+            ' Stores the flag and shows it on the radio buttons.
             mApplyToAll = value
+            rdbAll.Checked = value
+            rdbOccurrence.Checked = Not value
         End Set
     End Property
 End Class
