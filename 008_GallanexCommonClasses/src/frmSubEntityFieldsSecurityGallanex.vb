@@ -162,9 +162,10 @@ Public Class frmSubEntityFieldsSecurityGallanex
                 End Select
             End If
 
-            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf Me.cboAccess_SelectedIndexChanged
         Catch ex As Exception
             LogError.Write(ex, "cboAccess_SelectedIndexChanged")
+        Finally
+            AddHandler Me.cboAccess.SelectedIndexChanged, AddressOf Me.cboAccess_SelectedIndexChanged
         End Try
     End Sub
 
