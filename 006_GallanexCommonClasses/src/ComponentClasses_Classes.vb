@@ -346,8 +346,7 @@ End Class
 Public Class Users
 	Public Shared Function GetUserListRemoveContacts(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal cContactList As Act.Framework.Contacts.ContactList) As Act.Framework.Contacts.ContactList
 		Try
-			' The array has Count + 1 slots. Slots not filled with a user ID stay Guid.Empty
-			' and are passed on as well.
+			' The array is cut to the user IDs filled in below, so no empty ID is passed on.
 			Dim GuidArray(cContactList.Count) As Guid
 			Dim i As Integer = 0
 
@@ -357,6 +356,7 @@ Public Class Users
 					i += 1
 				End If
 			Next
+			ReDim Preserve GuidArray(i - 1)
 
 			' Only the IDs of contacts of type User are looked up, so ordinary contacts are
 			' left out of the result.
@@ -371,8 +371,8 @@ Public Class Users
 	'--------------------------------------------------------------------------------------------------
 	Public Shared Function GetUsersAsContactList(ByVal HostFramework As Act.Framework.ActFramework) As Act.Framework.Contacts.ContactList
 		Try
-			' Sized Length + 1, so the last slot stays Guid.Empty.
-			Dim GuidArray(HostFramework.Users.Users.Length) As Guid
+			' One slot per user.
+			Dim GuidArray(HostFramework.Users.Users.Length - 1) As Guid
 			Dim i As Integer = 0
 
 			For Each user As Act.Framework.Users.User In HostFramework.Users.Users
