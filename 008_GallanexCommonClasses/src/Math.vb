@@ -959,7 +959,7 @@ Public Class Math
 
                                     If cFieldDescriptor.ACTFieldType = CType(8, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(9, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(7, FieldDataType) Then
                                         sReplace = Gallanex.Common.Utilities.Strings.StripNonNumeric(cFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString)
-                                    ElseIf cFieldDescriptor.ACTFieldType = CType(10, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(12, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(13, FieldDataType) Then
+                                    ElseIf cFieldDescriptor.ACTFieldType = CType(10, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(12, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(13, FieldDataType) Then
                                         sReplace = "#" & cFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString & "#"
                                     ElseIf cFieldDescriptor.ACTFieldType = CType(0, FieldDataType) Then
                                         sReplace = cFieldDescriptor.GetValue(CurrentOpportunityProduct).ToString
@@ -978,9 +978,11 @@ Public Class Math
                                 'replace it and do another loop
 
 
+                            Else
+                                bCalculate = False
                             End If
 
-                            If sReplace = Nothing Or sReplace = String.Empty Then
+                            If cFieldDescriptor IsNot Nothing AndAlso (sReplace = Nothing Or sReplace = String.Empty) Then
                                 If cFieldDescriptor.ACTFieldType = CType(8, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(9, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(7, FieldDataType) Then
                                     sReplace = conReplaceNumber
                                 ElseIf cFieldDescriptor.ACTFieldType = CType(13, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(10, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(12, FieldDataType) Or cFieldDescriptor.ACTFieldType = CType(11, FieldDataType) Then
