@@ -1775,7 +1775,7 @@ Public Class Math
                         If fieldValueAlias.GetValue(CurrentOpportunityProduct) IsNot Nothing Then
                             If fieldValueAlias.ACTFieldType = FieldDataType.Currency Or fieldValueAlias.ACTFieldType = FieldDataType.Decimal Or fieldValueAlias.ACTFieldType = FieldDataType.Long Then
                                 fieldValue = Gallanex.Common.Utilities.Strings.StripNonNumeric(fieldValueAlias.GetValue(CurrentOpportunityProduct).ToString)
-                            ElseIf fieldValueAlias.ACTFieldType = FieldDataType.AlwaysDate Or fieldValueAlias.ACTFieldType = FieldDataType.ConditionalDate Or fieldValueAlias.ACTFieldType = FieldDataType.DateTime Then
+                            ElseIf fieldValueAlias.ACTFieldType = FieldDataType.AlwaysDate Or fieldValueAlias.ACTFieldType = FieldDataType.ConditionalDate Or fieldValueAlias.ACTFieldType = FieldDataType.DateTime Or fieldValueAlias.ACTFieldType = FieldDataType.OverdueAndCompletedDate Then
                                 fieldValue = "#" & fieldValueAlias.GetValue(CurrentOpportunityProduct).ToString & "#"
                             ElseIf fieldValueAlias.ACTFieldType = FieldDataType.Boolean Then
                                 fieldValue = fieldValueAlias.GetValue(CurrentOpportunityProduct).ToString.ToLower
