@@ -405,7 +405,7 @@ Partial Public Class Opportunities
             dExtAmount = GetOpportunityFieldDescriptorByColumnNameMutable(HostFramework, "TOTALEXTENDEDAMT").GetValue(cOpportunity)
             ' The result equals gross margin divided by the extended amount. With an amount of 200
             ' and a margin of 50, this gives 1 - (150 / 200) = 0.25.
-            If Not Convert.ToInt32(cOpportunity.GrossMargin) = 0 And Not Convert.ToInt32(dExtAmount) = 0 Then
+            If Not cOpportunity.GrossMargin = 0 And Not dExtAmount = 0 Then
                 cRow("OPPORTUNITY GrossMarginPercentage") = 1 - ((dExtAmount - cOpportunity.GrossMargin) / dExtAmount)
             Else
                 cRow("OPPORTUNITY GrossMarginPercentage") = 0
