@@ -47,8 +47,9 @@ Partial Public Class Opportunities
             Select Case PropertyName.ToUpper
                 Case "ActualCloseDate".ToUpper, "OPPORTUNITY.ActualCloseDate".ToUpper
                     ' GetValue returns Object, so ToShortDateString is late-bound. An empty
-                    ' date value throws, and the outer Catch turns that into ACTObjectIsNull.
-                    OpportunityGetValueReturnString = GetOpportunityFieldDescriptorByANYMutable(HostFramework, "ActualCloseDate").GetValue(CurrentOpportunity).ToShortDateString
+                    ' date value leaves the text empty.
+                    Dim oActualCloseDate As Object = GetOpportunityFieldDescriptorByANYMutable(HostFramework, "ActualCloseDate").GetValue(CurrentOpportunity)
+                    If oActualCloseDate IsNot Nothing Then OpportunityGetValueReturnString = oActualCloseDate.ToShortDateString
                 Case "Amount".ToUpper, "OPPORTUNITY.Amount".ToUpper
                     ' A stored format string that Decimal.ToString rejects throws
                     ' FormatException. The retry then uses "c", the current culture's currency
@@ -239,16 +240,11 @@ Partial Public Class Opportunities
                                     End Try
 
 
-                                ' Integer fields are converted to Decimal and use the same
-                                ' money format. With "c" under en-US, a value of 5 prints as
-                                ' $5.00.
+                                ' Integer fields are converted to Decimal and printed as plain
+                                ' numbers. A value of 5 prints as 5.
                                 Case Act.Framework.Database.FieldDataType.Int
 
-                                    Try
-                                        OpportunityGetValueReturnString = (CType(fd.GetValue(CurrentOpportunity), Decimal)).ToString(Format)
-                                    Catch ex As Exception
-                                        OpportunityGetValueReturnString = (CType(fd.GetValue(CurrentOpportunity), Decimal)).ToString("c")
-                                    End Try
+                                    OpportunityGetValueReturnString = (CType(fd.GetValue(CurrentOpportunity), Decimal)).ToString()
 
                                 Case Act.Framework.Database.FieldDataType.Date
                                     OpportunityGetValueReturnString = (CType((fd.GetValue(CurrentOpportunity)), Date)).ToShortDateString
