@@ -235,25 +235,27 @@ Partial Public Class Opportunities
                         Dim sTable As String = sFieldName.Substring(0, sFieldName.IndexOf("."))
                         Dim sField As String = sFieldName.Substring(sFieldName.IndexOf(".") + 1)
 
-                        If cOFD Is Nothing Then
+                        If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByAlias(HostFramework, sField)
+                        If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDisplayName(HostFramework, sField)
+                        If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByColumnName(HostFramework, sField)
+                        If cOFD Is Nothing Then cOFD = GetOpportunityFieldDescriptorByDataMember(HostFramework, sField)
+                    End If
+
+                    If cOFD Is Nothing Then
+                        If sFieldName.StartsWith("OPPORTUNITY ") Then
+                            cOFD = GetOpportunityFieldDescriptorByColumnName(HostFramework, sFieldName.Substring(12))
                         End If
                     End If
 
                     If cOFD Is Nothing Then
                         If sFieldName.StartsWith("OPPORTUNITY ") Then
-                            cOFD = GetOpportunityFieldDescriptorByColumnName(HostFramework, sFieldName.Substring(8))
+                            cOFD = GetOpportunityFieldDescriptorByDataMember(HostFramework, sFieldName.Substring(12))
                         End If
                     End If
 
                     If cOFD Is Nothing Then
                         If sFieldName.StartsWith("OPPORTUNITY ") Then
-                            cOFD = GetOpportunityFieldDescriptorByDataMember(HostFramework, sFieldName.Substring(8))
-                        End If
-                    End If
-
-                    If cOFD Is Nothing Then
-                        If sFieldName.StartsWith("OPPORTUNITY ") Then
-                            GetOpportunityFieldDescriptorByDisplayName(HostFramework, sFieldName.Substring(8))
+                            cOFD = GetOpportunityFieldDescriptorByDisplayName(HostFramework, sFieldName.Substring(12))
                         End If
                     End If
                 Catch ex As Exception
