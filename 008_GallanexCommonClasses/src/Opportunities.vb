@@ -30,7 +30,7 @@ Partial Public Class Opportunities
     ''' </summary>
     Public Shared Sub ChangeValues(ByVal HostFramework As Act.Framework.ActFramework, ByVal OpportunityList As OpportunityList, ByVal sType As String)
         Try
-            Dim vu As New Gallanex.Common.Views.UpdateOpportunities(HostFramework, Nothing)
+            Using vu As New Gallanex.Common.Views.UpdateOpportunities(HostFramework, Nothing)
             vu.SetLblText("Update " & OpportunityList.Count.ToString & " opportunities?")
             vu.SetbtnText("Update Now")
             If vu.ShowDialog = DialogResult.OK Then
@@ -69,6 +69,7 @@ Partial Public Class Opportunities
                     oppRow.Update()
                 Next 'End of FOR LOOP
             End If
+            End Using
         Catch ex As Exception
             ' The error is logged and not rethrown, so the caller is not told that part of the
             ' list was left unchanged.
