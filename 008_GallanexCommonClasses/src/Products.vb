@@ -147,6 +147,7 @@ Public Class Products
                 prefsEntityView, _
                 prefsToolkit, _
                 CurrentLayoutFileNameandPath)
+                frmSubEntityItemEditGallanexProducts = m_frmSubEntityItemEditGallanexProducts
             Else
                 m_frmSubEntityItemEditGallanexProducts = frmSubEntityItemEditGallanexProducts
             End If
@@ -362,7 +363,9 @@ Public Class Products
                                 Case ACTData.ACTFieldType.MEMO
                                     ' Memo fields are stored in the row as plain text converted
                                     ' from RTF, and each value gets its own RichTextBox.
-                                    ProductRow("OPPORTUNITYPRODUCT " & fd.DisplayName.ToUpper) = RTF.ConvertRTFtoTXT(CStr(fd.GetValue(OpportunityProduct)), New RichTextBox)
+                                    Using rtb As New RichTextBox
+                                        ProductRow("OPPORTUNITYPRODUCT " & fd.DisplayName.ToUpper) = RTF.ConvertRTFtoTXT(CStr(fd.GetValue(OpportunityProduct)), rtb)
+                                    End Using
                                 Case Else
                                     ProductRow("OPPORTUNITYPRODUCT " & fd.DisplayName.ToUpper) = fd.GetValue(OpportunityProduct)
                             End Select
