@@ -935,7 +935,9 @@ Public Class Products
                                 Case Act.Framework.Database.FieldDataType.RichText
                                     Dim sRichText As String
                                     sRichText = CStr(meProductFieldDescriptor.GetValue(OpportunityProduct))
-                                    sRichText = RTF.ConvertRTFtoTXT(sRichText, New RichTextBox)
+                                    Using rtb As New RichTextBox
+                                        sRichText = RTF.ConvertRTFtoTXT(sRichText, rtb)
+                                    End Using
                                     ProductRow("OPPORTUNITYPRODUCT " & meProductFieldDescriptor.DisplayName.ToUpper) = sRichText
                                 Case Else
                                     ProductRow("OPPORTUNITYPRODUCT " & meProductFieldDescriptor.DisplayName.ToUpper) = meProductFieldDescriptor.GetValue(OpportunityProduct)
