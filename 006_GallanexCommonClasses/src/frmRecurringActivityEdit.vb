@@ -26,7 +26,7 @@ Public Class frmRecurringActivityEdit
 #End Region
 
     ''' <summary>
-    ''' Setting this does not move the radio buttons.
+    ''' Setting this also moves the radio buttons.
     ''' </summary>
     Public Property isApplyToAll() As Boolean
         Get
@@ -34,6 +34,8 @@ Public Class frmRecurringActivityEdit
         End Get
         Set(ByVal value As Boolean)
             mApplyToAll = value
+            rdbAll.Checked = value
+            rdbOccurrence.Checked = Not value
         End Set
     End Property
 
