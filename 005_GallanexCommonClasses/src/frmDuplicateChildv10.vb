@@ -109,7 +109,7 @@ Public Class frmDuplicateChildv10
                 Row.Item("FieldDescriptor") = Nothing
             Next
 
-            ' If this throws, the outer Catch logs it and returns False, and no data is copied.
+            ' If this throws, the outer Catch logs it, tells the user and returns False, and no data is copied.
             DestinationEntityDescriptor = CustomSubEntity.NewSubEntity(HostFramework, sSystemName, sDisplayName, getParentEntities(), True, sDescription, dsStructure.Tables("Schema"))
             'If there is an error here, then the table was not created 
             If chkCopyData.Checked = True Then 'copy All existing data
@@ -229,7 +229,8 @@ Public Class frmDuplicateChildv10
             Return True
 
         Catch ex As Exception
-            Global.Gallanex.Common.Utilities.LogError.Write(ex, "SaveView")
+            Global.Gallanex.Common.Utilities.LogError.Write(ex, "CreateNewTable")
+            MessageBox.Show("The table could not be duplicated.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End Try
     End Function
