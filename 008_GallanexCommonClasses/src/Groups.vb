@@ -469,7 +469,7 @@ Public Class Groups
                         If dtDateValue = Nothing Then
                             returnValue = ""
                         Else
-                            returnValue = dtDateValue.ToLongDateString
+                            returnValue = dtDateValue.ToShortDateString
                         End If
                     Catch
 
@@ -562,12 +562,12 @@ Public Class Groups
                     End Try
                 Case Act.Framework.Database.FieldDataType.Decimal
                     Try
-                        iIntValue = CType(cFD.GetValue(CurrentGroup), Integer)
-                        If iIntValue = Nothing Then
+                        Dim dDecValue As Decimal = CType(cFD.GetValue(CurrentGroup), Decimal)
+                        If dDecValue = Nothing Then
                             returnValue = ""
                         Else
-                            ' "d" prints the integer without grouping or padding.
-                            returnValue = iIntValue.ToString("d")
+                            ' The decimal places are kept; there is no grouping or padding.
+                            returnValue = dDecValue.ToString()
                         End If
                     Catch
 
