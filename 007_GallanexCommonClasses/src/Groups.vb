@@ -540,15 +540,15 @@ Public Class Groups
                 Case CType(9, Database.FieldDataType)
 
                     '----------------------------------------
-                    ' INTEGER
+                    ' DECIMAL
                     '----------------------------------------
                     Try
-                        oInt = CType(cField.GetValue(CurrentGroup), Integer)
+                        Dim oDecimal As Decimal = CType(cField.GetValue(CurrentGroup), Decimal)
 
-                        If oInt = 0 Then
+                        If oDecimal = 0 Then
                             sTmp = ""
                         Else
-                            sTmp = oInt.ToString("d")
+                            sTmp = oDecimal.ToString()
                         End If
 
                     Catch
