@@ -489,8 +489,8 @@ Public Class Histories
             GridExColumnCreate(GridEx, FieldDataType.Character, "HISTORY", "REGARDING", "REGARDING", "Regarding", lVisible)
             GridExColumnCreate(GridEx, FieldDataType.Memo, "HISTORY", "DETAILS", "DETAILS", "Details", lVisible)
             If GridEx.RootTable.Columns("HISTORY REGARDING") IsNot Nothing Then
-                GridEx.RootTable.Columns("HISTORY DETAILS").Width = 400
-                GridEx.RootTable.Columns("HISTORY DETAILS").MaxLines = 4
+                GridEx.RootTable.Columns("HISTORY REGARDING").Width = 400
+                GridEx.RootTable.Columns("HISTORY REGARDING").MaxLines = 4
             End If
             ' Details is shown up to 300 wide and wraps to four lines.
             If GridEx.RootTable.Columns("HISTORY DETAILS") IsNot Nothing Then
@@ -545,10 +545,10 @@ Public Class Histories
             If CustomColumns Then
                 GridExColumnCreate(mGrid, FieldDataType.Character, "HISTORY", "HISTORY Type", "HISTORY Type", "Type", True)
                 GridExColumnCreate(mGrid, FieldDataType.Character, "HISTORY", "HISTORY Type Description", "HISTORY Type Description", "Type Description", True)
-                GridExColumnCreate(mGrid, FieldDataType.Character, "HISTORY", "HISTORY Details", "HISTORY Details", "Details", True)
+                GridExColumnCreate(mGrid, FieldDataType.Memo, "HISTORY", "HISTORY Details", "HISTORY Details", "Details", True)
                 GridExColumnCreate(mGrid, FieldDataType.Date, "HISTORY", "HISTORY CreateDate", "HISTORY CreateDate", "CreateDate", True)
                 GridExColumnCreate(mGrid, FieldDataType.Character, "HISTORY", "HISTORY CreateUserName", "HISTORY CreateUserName", "CreateUserName", True)
-                GridExColumnCreate(mGrid, FieldDataType.Memo, "HISTORY", "HISTORY Regarding", "HISTORY Regarding", "Regarding", True)
+                GridExColumnCreate(mGrid, FieldDataType.Character, "HISTORY", "HISTORY Regarding", "HISTORY Regarding", "Regarding", True)
             End If
 
             For Each dbField In HostFramework.Histories.GetFieldDescriptors
