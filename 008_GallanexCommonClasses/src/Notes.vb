@@ -55,9 +55,10 @@ Public Class Notes
     ''' rows are read, because the reader runs with CommandBehavior.SchemaOnly.
     ''' </summary>
     Public Shared Function GetDataTableSchemaOnly(ByVal CurrentConnectionString As String) As DataTable
+        Dim lConection As New OleDb.OleDbConnection()
+        Dim lCommand As New OleDb.OleDbCommand()
+        Dim lReader As OleDb.OleDbDataReader = Nothing
         Try
-            Dim lConection As New OleDb.OleDbConnection()
-            Dim lCommand As New OleDb.OleDbCommand()
 
             lConection.ConnectionString = CurrentConnectionString
             lConection.Open()
@@ -65,7 +66,7 @@ Public Class Notes
             lCommand.Connection = lConection
             lCommand.CommandText = "SELECT * FROM NOTE"
 
-            Dim lReader As OleDb.OleDbDataReader = lCommand.ExecuteReader(CommandBehavior.SchemaOnly)
+            lReader = lCommand.ExecuteReader(CommandBehavior.SchemaOnly)
             Dim lResultsTable As DataTable = lReader.GetSchemaTable
             Dim lDataTable As New DataTable("NOTE")
             Dim lColumnList As New List(Of DataColumn)()
@@ -107,7 +108,8 @@ Public Class Notes
             Throw ex
 
         Finally
-
+            If Not lReader Is Nothing Then lReader.Close()
+            lConection.Close()
         End Try
     End Function
 
