@@ -127,10 +127,14 @@ Public Class frmNewContactValnotix
             Else  'contact exists
                 'ask user if they wish to just add inworkexperience to request
                 Dim result As DialogResult
-                ' An existing contact's fields are left unchanged; only the work-experience rows
-                ' are added. Answering No leaves the form open with its input intact.
+                ' An existing contact's fields are left unchanged; it is attached to the request
+                ' and the work-experience rows are added. Answering No leaves the form open with
+                ' its input intact.
                 result = MessageBox.Show("Contact exists.  Attach to request and add work experience?", "New Contact", MessageBoxButtons.YesNo)
                 If result = DialogResult.Yes Then
+                    gForm.GetEntityItem().SetContacts(gHostFramework.Contacts.GetContactAsContactList(gCon))
+                    gForm.GetEntityItem().Update()
+
                     CreateWorkExperience(gCon, wumanager, dteStart1, dteEnd1, txtNote1, txtCompany1)
                     CreateWorkExperience(gCon, wumanager, dteStart2, dteEnd2, txtNote2, txtCompany2)
                     CreateWorkExperience(gCon, wumanager, dteStart3, dteEnd3, txtNote3, txtCompany3)
@@ -268,9 +272,9 @@ Public Class frmNewContactValnotix
             If strName.Trim = "" Then
                 Return Nothing
             Else
-                ' This is a substring match, so "Ann" also finds "Joanne". Only the first match is
-                ' returned.
-                criteria(0) = New Criteria(LogicalOperator.And, 0, 0, gHostFramework.Lookups.GetCriteriaColumn(field), OperatorEnum.Contains, strName)
+                ' This is a whole-name match, so "Ann" does not find "Joanne". Only the first match
+                ' is returned.
+                criteria(0) = New Criteria(LogicalOperator.And, 0, 0, gHostFramework.Lookups.GetCriteriaColumn(field), OperatorEnum.EqualTo, strName)
             End If
 
             ' The last criterion has nothing after it to join, so its operator is cleared to None.
