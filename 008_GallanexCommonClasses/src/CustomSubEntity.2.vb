@@ -102,7 +102,7 @@ Partial Public Class CustomSubEntity
 
             'get class
             Dim sc As Act.Framework.CustomEntities.CustomSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex) = ACTFM.CustomEntities.GetSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)(cEntityDescriptor)
-            If cEntityDescriptor Is Nothing Then
+            If sc Is Nothing Then
                 Throw New Gallanex.Common.Classes.ExceptionCustom.ACTEntityManagerIsNull("Entity manager was not found:" & sEntityName)
             End If
 
