@@ -204,7 +204,7 @@ Partial Public Class CustomSubEntity
                                     ' precision columns below override these defaults; for
                                     ' example, Currency starts at length 12 with precision
                                     ' 10,2.
-                                    Select Case oRowV4("ACTFieldType")
+                                    Select Case oRowV4("ACTFieldType").ToString
                                         Case "AnnualEvent"
                                             FieldTypeV4 = Act.Framework.Database.FieldDataType.AnnualEvent
                                             LengthV4 = 8
