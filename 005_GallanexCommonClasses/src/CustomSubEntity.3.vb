@@ -143,7 +143,7 @@ Partial Public Class CustomSubEntity
 
                                ' Calculated, Email and Phone map to plain Character fields. Any
                                ' unrecognised type name falls back to Character with length 128.
-                               Select Case row("ACTFieldType")
+                               Select Case row("ACTFieldType").ToString
                                    Case "AnnualEvent"
                                        ACTFieldType = FieldDataType.AnnualEvent
                                        iDataLength = 8

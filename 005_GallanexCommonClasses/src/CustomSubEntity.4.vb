@@ -184,7 +184,7 @@ Partial Public Class CustomSubEntity
 									' values. Calculated, Email and Phone are stored as plain
 									' strings, and an unknown type falls back to a
 									' 128-character string.
-									Select Case row("ACTFieldType")
+									Select Case row("ACTFieldType").ToString
 										Case "AnnualEvent"
 											oACTFieldType = FieldDataType.AnnualEvent
 											iLength = 8

@@ -312,7 +312,7 @@ Partial Public Class CustomSubEntity
                      ' Sets the default length and precision for each type. Calculated, Email,
                      ' Phone and unknown types all become plain character strings; Phone gets 64
                      ' and the others 128.
-                     Select Case ddrow("ACTFieldType")
+                     Select Case ddrow("ACTFieldType").ToString
                         Case "AnnualEvent"
                            eActFieldtype = FieldDataType.AnnualEvent
                            nLength = 8

@@ -174,7 +174,7 @@ Partial Public Class CustomSubEntity
                             ' Calculated, Email, Phone and any unknown type are stored as
                             ' Character. The lengths and precisions set here are defaults that the
                             ' Length and precision columns below may override.
-                            Select Case dr("ACTFieldType")
+                            Select Case dr("ACTFieldType").ToString
                                 Case "AnnualEvent"
                                     datatype = FieldDataType.AnnualEvent
                                     ilength = 8

@@ -92,7 +92,7 @@ Partial Public Class CustomSubEntity
                             ' Each type sets a default length and precision that the Length and
                             ' precision columns below may override. Calculated, Email, Phone and
                             ' any unknown type are all created as plain string fields.
-                            Select Case fieldrow("ACTFieldType")
+                            Select Case fieldrow("ACTFieldType").ToString
                                 Case "AnnualEvent"
 
                                     actFieldType = FieldDataType.AnnualEvent

@@ -152,7 +152,7 @@ Partial Public Class CustomSubEntity
 
                                     Dim fldFieldType As Act.Framework.Database.FieldDataType = FieldDataType.Text
 
-                                    Select Case dr("ACTFieldType")
+                                    Select Case dr("ACTFieldType").ToString
                                         Case "AnnualEvent"
                                             fldFieldType = FieldDataType.ANNIVERSARY
                                             fieldLength = 8

@@ -172,7 +172,7 @@ Partial Public Class CustomSubEntity
                             ' that the Length and precision columns below may override.
                             ' Calculated fields are stored as Character of 128, and any
                             ' unknown type name also falls back to Character of 128.
-                            Select Case dr("ACTFieldType")
+                            Select Case dr("ACTFieldType").ToString
                                 Case "AnnualEvent"
                                     CurrentFieldDataType = Act.Framework.Database.FieldDataType.AnnualEvent
                                     DefinedFieldLen = 8
