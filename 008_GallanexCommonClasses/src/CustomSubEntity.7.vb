@@ -54,11 +54,12 @@ Partial Public Class CustomSubEntity
                                                         ByRef frmSubEntityItemEditGallanex As System.Windows.Forms.Form, _
                                                         ByVal ShowPopupForm As Boolean _
                                                         ) As Gallanex.Common.Classes.CustomSubEntityGallanex
+        Dim cSubEntityItem As CustomSubEntityGallanex = Nothing
         Try
 
             ' The new record is added to the binding source before any picker opens, so each
             ' picker is handed the record it is choosing links for.
-            Dim cSubEntityItem As CustomSubEntityGallanex = entitybindingsource.AddNew()
+            cSubEntityItem = entitybindingsource.AddNew()
 
             'Type  "show picker form"
 
@@ -254,11 +255,16 @@ Partial Public Class CustomSubEntity
                 Else
 
                     ' The record is saved only when the dialog returns OK. Any other result
-                    ' returns Nothing, the same value used for a cancelled picker.
-                    If frmSubEntityItemEditGallanex1.ShowEntityDialog(cSubEntityItem, entitybindingsource.DataSource) = DialogResult.OK Then
+                    ' cancels the new record unless it was saved in the dialog, and returns
+                    ' Nothing, the same value used for a cancelled picker. A form made here is
+                    ' disposed once closed.
+                    Dim dlgResult As DialogResult = frmSubEntityItemEditGallanex1.ShowEntityDialog(cSubEntityItem, entitybindingsource.DataSource)
+                    If frmSubEntityItemEditGallanex Is Nothing Then frmSubEntityItemEditGallanex1.Dispose()
+                    If dlgResult = DialogResult.OK Then
                         cSubEntityItem.Update()
                         Return cSubEntityItem
                     Else
+                        If cSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
                         Return Nothing
                     End If
 
@@ -271,11 +277,13 @@ Partial Public Class CustomSubEntity
 
 
         Catch ex1 As Act.Framework.PermissionDeniedException
-            ' A permission error shows a warning, and any other error is logged. Both fall through
-            ' to Nothing, so callers cannot tell an error from a cancel.
+            ' A permission error shows a warning, and any other error is logged and cancels the
+            ' unsaved new record. Both fall through to Nothing, so callers cannot tell an error
+            ' from a cancel.
             MessageBox.Show(ex1.Message, "Gallanex.UI.Impact.v5", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex As Exception
             LogError.Write(ex, "SubEntityItemAddToBindingSource")
+            If cSubEntityItem IsNot Nothing AndAlso cSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
 
         End Try
         Return Nothing
@@ -329,7 +337,9 @@ Partial Public Class CustomSubEntity
                 ' The "Duplicate ..." settings read below come from PreferencesEntity, which is
                 ' the same object this dialog receives.
                 dupForm = New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
-                If dupForm.ShowDialog = DialogResult.OK Then
+                Dim dupResult As DialogResult = dupForm.ShowDialog
+                dupForm.Dispose()
+                If dupResult = DialogResult.OK Then
 
                 Else
                     Return Nothing
