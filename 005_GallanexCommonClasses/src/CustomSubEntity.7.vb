@@ -258,12 +258,12 @@ Partial Public Class CustomSubEntity
                                                 ByVal ShowPopupForm As Boolean) As CustomSubEntityGallanex
 
 
+        Dim SubEntityItem As CustomSubEntityGallanex = Nothing
         Try
 
             ' The item is created through the binding source before any picker is shown. A
-            ' cancelled picker cancels it; the other Return Nothing paths below neither cancel
-            ' nor remove it.
-            Dim SubEntityItem As CustomSubEntityGallanex = CType(entitybindingsource.AddNew, CustomSubEntityGallanex)
+            ' cancelled picker, a cancelled dialog or an error cancels it while it is unsaved.
+            SubEntityItem = CType(entitybindingsource.AddNew, CustomSubEntityGallanex)
 
 
             ' Preference keys are built from the entity name; for an entity "Invoices" the key
@@ -415,10 +415,11 @@ Partial Public Class CustomSubEntity
                     Select Case frmSubEntityItemEditGallanex.ShowEntityDialog(SubEntityItem, DirectCast(entitybindingsource.DataSource, CustomEntityList(Of CustomSubEntityGallanex)))
                         Case DialogResult.OK
                             ' The item is saved only when the dialog returns OK. A cancelled
-                            ' dialog returns Nothing without saving or removing the item.
+                            ' dialog returns Nothing and cancels the item unless it was saved.
                             SubEntityItem.Update()
                             Return SubEntityItem
                         Case Else
+                            If SubEntityItem.IsNew Then entitybindingsource.CancelEdit()
                             Return Nothing
                     End Select
 
@@ -435,6 +436,7 @@ Partial Public Class CustomSubEntity
             MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v11", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception
             LogError.Write(ex, "SubEntityItemAddToBindingSource")
+            If SubEntityItem IsNot Nothing AndAlso SubEntityItem.IsNew Then entitybindingsource.CancelEdit()
         End Try
 
         Return Nothing

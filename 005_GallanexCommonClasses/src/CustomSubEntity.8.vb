@@ -30,6 +30,7 @@ Partial Public Class CustomSubEntity
                 'pattern chooser
                 Dim form As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
                 Dim Result As System.Windows.Forms.DialogResult = form.ShowDialog()
+                form.Dispose()
                 ' Cancelling returns before any record is created.
                 If Result <> Windows.Forms.DialogResult.OK Then
                     Return Nothing

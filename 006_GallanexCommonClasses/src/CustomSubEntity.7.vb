@@ -23,10 +23,11 @@ Partial Public Class CustomSubEntity
     ''' </summary>
     Public Shared Function SubEntityItemAddToBindingSource(ByVal HostApplication As Object, ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityViewMode As GallanexEnumorators.EntityViewMode, ByVal EntityTabMode As GallanexEnumorators.EntityTabMode, ByVal entityname As String, ByVal entitymanager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal entitybindingsource As BindingSource, ByVal parententitymanager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal parententityitem As CustomSubEntityGallanex, ByVal cGridex As Janus.Windows.GridEX.GridEX, ByVal cContactList As Act.Framework.Contacts.ContactList, ByVal cCompanyList As Act.Framework.Companies.CompanyList, ByVal cGroupList As Act.Framework.Groups.GroupList, ByVal cOpportunityList As Act.Framework.Opportunities.OpportunityList, ByVal prefsEntityView As Gallanex.Common.Classes.Preferences_View, ByVal prefsNetwork As Preferences_Impact, ByVal CurrentLayoutFileName As String, ByVal sParentEntityIDString As String, ByVal sParentEntityNameString As String, ByRef frmSubEntityItemEditGallanex As frmSubEntityItemEditGallanex, ByVal ShowPopupForm As Boolean) As CustomSubEntityGallanex
 
+        Dim cSubEntityItem As CustomSubEntityGallanex = Nothing
         Try
 
             ' Crate a new SubEntityItem and add it to the Binidng source.
-            Dim cSubEntityItem As CustomSubEntityGallanex = entitybindingsource.AddNew
+            cSubEntityItem = entitybindingsource.AddNew
 
 
             ' When needtoAsk is TRUE, the links are set on the item here, so the default-value
@@ -151,12 +152,13 @@ Partial Public Class CustomSubEntity
                 Else
 
                     ' Only OK saves the item. Any other result returns Nothing without calling
-                    ' Update.
+                    ' Update, and cancels the item unless it was saved in the form.
                     Dim resultDialog As DialogResult = frmSubEntityItemEditGallanex.ShowEntityDialog(cSubEntityItem, entitybindingsource.DataSource)
                     If resultDialog = DialogResult.OK Then
                         cSubEntityItem.Update()
                         Return cSubEntityItem
                     Else
+                        If cSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
                         Return Nothing
                     End If
 
@@ -173,8 +175,10 @@ Partial Public Class CustomSubEntity
             ' After the message, control falls through to the final Return Nothing.
             MessageBox.Show(ex.Message, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch ex As Exception
-            ' Other errors are logged and not rethrown, so the caller sees Nothing.
+            ' Other errors are logged and not rethrown, so the caller sees Nothing; an unsaved
+            ' new item is cancelled.
             LogError.Write(ex, "SubEntityItemAddToBindingSource")
+            If cSubEntityItem IsNot Nothing AndAlso cSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
             Return Nothing
         End Try
         Return Nothing

@@ -26,10 +26,11 @@ Partial Public Class CustomSubEntity
         Try
             Dim icount As Integer = 1
             If ShowDuplicatePattern = True Then
-                Dim DuplicateForm As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
+                Using DuplicateForm As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
                 If DuplicateForm.ShowDialog <> Windows.Forms.DialogResult.OK Then
                     Return Nothing
                 End If
+                End Using
                 Try
                     ' The count is read only after the dialog closes with OK, so the value saved
                     ' by the form is the one used. A value that cannot be converted falls back to

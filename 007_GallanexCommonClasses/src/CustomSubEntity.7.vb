@@ -222,8 +222,8 @@ Partial Public Class CustomSubEntity
                                                              ByVal sParentEntityNameString As String, _
                                                              ByRef SubEntityItemEditGallanex As Form, _
                                                              ByVal ShowPopupForm As Boolean) As CustomSubEntityGallanex
+        Dim cNewSubEntityItem As CustomSubEntityGallanex = Nothing
         Try
-            Dim cNewSubEntityItem As CustomSubEntityGallanex
 
             ' Only four Nothing lists stop the add. An empty but non-Nothing list gets past this
             ' check, so the item is still created.
@@ -362,11 +362,15 @@ Partial Public Class CustomSubEntity
                     SubEntityItemEditControl.Show()
                 Else
                     ' In the modal case the item is saved only on OK; any other result returns
-                    ' Nothing.
-                    If SubEntityItemEditControl.ShowEntityDialog(cNewSubEntityItem, entitybindingsource.DataSource) = DialogResult.OK Then
+                    ' Nothing and cancels the item unless it was saved. A form made here is
+                    ' disposed once closed.
+                    Dim EditResult As DialogResult = SubEntityItemEditControl.ShowEntityDialog(cNewSubEntityItem, entitybindingsource.DataSource)
+                    If SubEntityItemEditGallanex Is Nothing Then SubEntityItemEditControl.Dispose()
+                    If EditResult = DialogResult.OK Then
                         cNewSubEntityItem.Update()
                         Return cNewSubEntityItem
                     Else
+                        If cNewSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
                         Return Nothing
                     End If
                 End If
@@ -379,8 +383,10 @@ Partial Public Class CustomSubEntity
         Catch ex As Act.Framework.PermissionDeniedException
             MessageBox.Show(ex.Message, "Gallanex.UI.Impact.v4", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Catch ex As Exception
-            ' Other errors are logged and not rethrown; the function then returns Nothing.
+            ' Other errors are logged and not rethrown; the function then returns Nothing and
+            ' an unsaved new item is cancelled.
             LogError.Write(ex, "SubEntityItemAddToBindingSource")
+            If cNewSubEntityItem IsNot Nothing AndAlso cNewSubEntityItem.IsNew Then entitybindingsource.CancelEdit()
         End Try
     End Function
 #End Region

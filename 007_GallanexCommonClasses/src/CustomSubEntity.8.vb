@@ -20,11 +20,12 @@ Partial Public Class CustomSubEntity
 
         Try
             If ShowDuplicatePattern = True Then
-                Dim frmDuplicatePrompt As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
+                Using frmDuplicatePrompt As New frmDuplicate(HostApplication, HostFramework, entitymanager, PreferencesEntity)
 
                 ' Cancelling here returns before AddNew, so no new row is added to the binding
                 ' source.
                 If frmDuplicatePrompt.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Return Nothing
+                End Using
             End If
 
 
