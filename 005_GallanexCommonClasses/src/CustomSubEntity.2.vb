@@ -520,6 +520,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
 
@@ -557,6 +559,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
             Try

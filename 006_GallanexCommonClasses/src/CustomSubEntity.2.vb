@@ -444,6 +444,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
             ' Failures while unlocking or refreshing the schema are swallowed, so the
             ' descriptor is still returned after the update itself succeeded.
@@ -483,6 +485,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
             ' Unlock and refresh errors are ignored, as in UpdateDescription.

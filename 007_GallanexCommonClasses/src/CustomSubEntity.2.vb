@@ -332,6 +332,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                DescriptorBaseManager.ResumeNotification()
             End Try
 
             ' Errors while unlocking or refreshing are ignored, so the update counts as done once
@@ -366,6 +368,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                DescriptorBaseManager.ResumeNotification()
             End Try
             Try
                 HostFramework.Database.UnlockDatabase()

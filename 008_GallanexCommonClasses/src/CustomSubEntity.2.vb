@@ -362,6 +362,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
             ' Failures while unlocking or refreshing are swallowed, so the update still counts as
@@ -399,6 +401,8 @@ Partial Public Class CustomSubEntity
             Catch
                 HostFramework.Database.UnlockDatabase()
                 Throw
+            Finally
+                Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
             End Try
 
             Try
