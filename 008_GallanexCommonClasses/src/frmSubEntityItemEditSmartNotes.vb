@@ -1786,10 +1786,10 @@ Partial Public Class frmSubEntityItemEditSmartNotes
                         strOverRideField = cRow("OverRideField").ToString
 
                         strOverRide = String.Empty
-                        If Not strOverRideField Is Nothing Then
-                            ' Unlike the full pass, a malformed OverRideField is not caught here.
-                            ' The exception ends this targeted pass and is logged, and the full
-                            ' pass below still runs.
+                        If Not strOverRideField Is Nothing AndAlso strOverRideField <> String.Empty Then
+                            ' An empty OverRideField means no override. Unlike the full pass, a
+                            ' malformed one is not caught here. The exception ends this targeted
+                            ' pass and is logged, and the full pass below still runs.
                             strOverRide = strOverRideField.Substring(strOverRideField.IndexOf("[") + 1, strOverRideField.IndexOf("]") - strOverRideField.IndexOf("[") - 1)
                         End If
 
@@ -2626,8 +2626,8 @@ Partial Public Class frmSubEntityItemEditSmartNotes
 
         ElseIf strKey = Me.mnuNote_Delete.Key.ToString Then
             RaiseEvent btnDeleteClick(sender, e)
-            ' Ignore is set before btnDelete_Click asks for confirmation.
-            Me.DialogResult() = DialogResult.Ignore
+            ' btnDelete_Click sets Ignore itself once the delete is confirmed.
+            Me.DialogResult() = DialogResult.None
             btnDelete_Click(sender, e)
 
         ElseIf strKey = Me.mnuNote_DockAll.Key.ToString Then
