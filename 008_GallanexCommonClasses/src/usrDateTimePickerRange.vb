@@ -641,6 +641,7 @@ Public Class usrDateTimePickerRange
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 11))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 12))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 13))
+            Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 14))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 15))
             Me.cboDuration.Items.Add(getDurationItem(60 * 24 * 30))
             ' Overrides the designer's background colour.
