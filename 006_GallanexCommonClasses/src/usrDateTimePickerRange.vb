@@ -328,6 +328,7 @@ Public Class usrDateTimePickerRange
             Me.cboDuration.Items.Add(getDurationItem(15840))
             Me.cboDuration.Items.Add(getDurationItem(17280))
             Me.cboDuration.Items.Add(getDurationItem(18720))
+            Me.cboDuration.Items.Add(getDurationItem(20160))
             Me.cboDuration.Items.Add(getDurationItem(21600))
             Me.cboDuration.Items.Add(getDurationItem(43200))
             ' This overrides the white BackColor set in the designer.
