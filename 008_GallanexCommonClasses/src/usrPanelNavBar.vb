@@ -261,8 +261,8 @@ Friend Class usrPanelNavBar
         mnuNavNext.Enabled = InheritableBoolean.False
         mnuNavLast.Enabled = InheritableBoolean.False
 
-        ' New is always disabled here and nothing in this method enables it again.
-        mnuNew.Enabled = InheritableBoolean.False
+        ' New is always enabled here; a screen without New hides it through ACTShowNewButton.
+        mnuNew.Enabled = InheritableBoolean.True
 
 
         Try
