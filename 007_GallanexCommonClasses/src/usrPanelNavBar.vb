@@ -248,8 +248,8 @@ Property ACTShowCancelButton() As Boolean
 
 
     ''' <summary>
-    ''' Everything is switched off first, and only the branches below turn buttons back on. New is
-    ''' disabled here and nothing in this method enables it again.
+    ''' The navigation buttons are switched off first, and only the branches below turn them back
+    ''' on. New is always enabled; a screen without New hides it through ACTShowNewButton.
     ''' </summary>
     Public Sub UpdateNavBar(ByVal bs As System.Windows.Forms.BindingSource)
         Me.mnuNavBack.Enabled = Janus.Windows.UI.InheritableBoolean.False
@@ -257,7 +257,7 @@ Property ACTShowCancelButton() As Boolean
         Me.mnuNavPositionText.Enabled = Janus.Windows.UI.InheritableBoolean.True
         Me.mnuNavNext.Enabled = Janus.Windows.UI.InheritableBoolean.False
         Me.mnuNavLast.Enabled = Janus.Windows.UI.InheritableBoolean.False
-        Me.mnuNew.Enabled = Janus.Windows.UI.InheritableBoolean.False
+        Me.mnuNew.Enabled = Janus.Windows.UI.InheritableBoolean.True
 
         Try
             ' With no binding source every navigation button stays disabled and the position text
