@@ -16,9 +16,10 @@ Public Class EditorDropdownCascade
     Inherits CustomControls.FormGallanex
     ''' <summary>
     ''' Tells the caller whether Cancel was pressed, since the form is hidden rather than closed and
-    ''' stays readable after ShowDialog returns.
+    ''' stays readable after ShowDialog returns. Only OK clears it, so closing with the window's
+    ''' close box counts as Cancel.
     ''' </summary>
-    Public IsCanceled As Boolean = False
+    Public IsCanceled As Boolean = True
     Private PanelCascadeGallanex As PanelCascadeGallanex = Nothing
     Private CurrentValue As Object
     Private PropertyName As String
