@@ -184,9 +184,10 @@ Public Class frmSubEntityFieldsSecurityGallanex
                            Me.cboAccess.SelectedItem = "Full Access"
                    End Select
                End If
-               AddHandler cboAccess.SelectedIndexChanged, AddressOf cboAccess_SelectedIndexChanged
            Catch ex As Exception
                LogError.Write(ex, "cboAccess_SelectedIndexChanged")
+           Finally
+               AddHandler cboAccess.SelectedIndexChanged, AddressOf cboAccess_SelectedIndexChanged
            End Try
        End Sub
        Private Sub uiBtnBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnBack.Click
