@@ -490,6 +490,7 @@ Public Class frmSubEntityFieldsGallanex
                         FieldDescriptor.Attributes.Item(FieldProperty.DefaultValue) = New DefaultValueAttribute(uicboDefautlValue.Text)
                     Catch ex As Exception
                         Dim strConvert As String = ""
+                        Throw
                     End Try
                 End If
             End If
@@ -864,6 +865,7 @@ Public Class frmSubEntityFieldsGallanex
                 Next
                 uicboPickList.SelectedItem = selected
             End If
+            frm.Dispose()
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "btnDropdownCreate_Click")
@@ -896,6 +898,7 @@ Public Class frmSubEntityFieldsGallanex
                     Next
                     uicboPickList.SelectedItem = selected
                 End If
+                frm.Dispose()
             Else
                 MessageBox.Show("There is no pick list attached to the field.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
