@@ -580,7 +580,7 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                     Try
                         FieldDescriptor.Attributes(FieldProperty.TriggerDefaultValue) = New Act.Framework.MutableEntities.DefaultFieldValueAttribute(uicboDefautlValue.Text)
                     Catch ex As Exception
-
+                        Throw
                     End Try
 
                 End If
@@ -1040,6 +1040,7 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                 Next
                 uicboPickList.SelectedItem = temp
             End If
+            frm.Dispose()
         Catch ex As Exception
             LogError.Write(ex, "btnDropdownCreate_Click")
         End Try
@@ -1069,6 +1070,7 @@ Public Class frmSubEntityFieldsGallanex : Inherits FormGallanex
                     Next
                     uicboPickList.SelectedItem = temp
                 End If
+                frm.Dispose()
             Else
                 MessageBox.Show("There is no pick list attached to the field.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
