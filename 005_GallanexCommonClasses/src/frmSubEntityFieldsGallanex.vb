@@ -627,9 +627,10 @@ Public Class frmSubEntityFieldsGallanex
                     Try
                         Me.FieldDescriptor.Attributes.Item(FieldProperty.DefaultValue) = New DefaultValueAttribute(uicboDefautlValue.Text)
                     Catch ex As Exception
-                        ' A DefaultValueAttribute that cannot be built from the text is skipped so
-                        ' the remaining settings are still saved.
+                        ' A DefaultValueAttribute that cannot be built from the text stops the save
+                        ' and is reported, so the field is not saved without its default value.
                         Dim strMsg As String = "" ' form cannot contain default value attribute
+                        Throw
                     End Try
                 End If
             End If
@@ -1125,6 +1126,7 @@ Public Class frmSubEntityFieldsGallanex
 
                 uicboPickList.SelectedItem = cpicklist
             End If
+            cpicklistEditor.Dispose()
 
             ' ***********************************************************************************************
         Catch ex As Exception
@@ -1175,6 +1177,7 @@ Public Class frmSubEntityFieldsGallanex
                     uicboPickList.SelectedItem = string1
 
                 End If
+                cpicklistEditor.Dispose()
 
 
             Else

@@ -517,6 +517,7 @@ Public Class frmSubEntityFieldsGallanex
                     Try
                         FieldDescriptor.Attributes.Item(FieldProperty.DefaultValue) = New DefaultValueAttribute(uicboDefautlValue.Text)
                     Catch ex As Exception
+                        Throw
                     End Try
 
                 End If
@@ -946,6 +947,7 @@ Public Class frmSubEntityFieldsGallanex
                 ' present, the combo keeps no selection.
                 uicboPickList.SelectedItem = currentSelection
             End If
+            pe.Dispose()
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "btnDropdownCreate_Click")
         End Try
@@ -984,6 +986,7 @@ Public Class frmSubEntityFieldsGallanex
                         uicboPickList.SelectedItem = currentSelection
 
                     End If
+                    pe.Dispose()
                 Else
                     MessageBox.Show("There is no pick list attached to the field.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
