@@ -137,7 +137,7 @@ Public Class frmSubEntityItemEditGallanex
             Return _RememberLastPosition
         End Get
         Set(ByVal Value As Boolean)
-            _RememberLastPosition = False
+            _RememberLastPosition = Value
         End Set
     End Property
 
@@ -878,11 +878,9 @@ Public Class frmSubEntityItemEditGallanex
                 e.Cancel = True
                 Exit Sub
             ElseIf Me.DialogResult = Windows.Forms.DialogResult.Cancel Then
+                ' The close events of a cancel are raised by FormClosing once the cancel is
+                ' confirmed.
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs())
-                Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, , Me.Preferences_Entity)
-                RaiseEvent EventFormClose(Me, args)
-                e.Cancel = args.Cancel
                 Exit Sub
             ElseIf DialogResult = Windows.Forms.DialogResult.OK Then
                 e.Cancel = False
@@ -962,6 +960,10 @@ Public Class frmSubEntityItemEditGallanex
                 e.Cancel = False
 
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel 'so the navbar accepts the close/cancel event also.
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs())
+                Dim closeArgs As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, , Me.Preferences_Entity)
+                RaiseEvent EventFormClose(Me, closeArgs)
+                e.Cancel = closeArgs.Cancel
                 Dim args As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, , Nothing)
                 ' The sender is the current record, and no entity preferences are passed in args.
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, args)
@@ -1125,8 +1127,8 @@ Public Class frmSubEntityItemEditGallanex
             End If
 
         Catch ex As Act.Framework.MutableEntities.MutableEntityMetaDataArgumentException
-            'Because you can not bind controls to a readonly MutableEntityField, it then skips the error.
-            CObj(cControl).ReadOnly = False
+            'Because you can not bind controls to a readonly MutableEntityField, the control is made read-only.
+            CObj(cControl).ReadOnly = True
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try
@@ -1522,6 +1524,7 @@ Public Class frmSubEntityItemEditGallanex
                 Catch ex As Exception
                     LogError.Write(ex, "ToolKitDesigner.ShowDialog")
                 End Try
+                cDSDesigner.Dispose()
                 ' Reloaded after the designer closes so formula and layout edits take effect on
                 ' this form.
                 Me.oDSMathFunctions = Me.PreferencesNetwork.GetMathFunctionsDataSet(Me.EntityName)
@@ -1868,6 +1871,7 @@ Public Class frmSubEntityItemEditGallanex
                 ' The custom entity list and manager arguments are always Nothing here.
                 Dim cForm As New frmDialogPrintEntity(CType(Me.HostApplication, Act.UI.ActApplication), Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, ACTData.ACTTableName.TBL_CUSTOM, String.Empty, Nothing, Me.EntityBindingSource.Current, Me.EntityManager, Me.ParentEntityItem, Me.ParentEntityManager, oCustomEntityList, oCustomEntityManager, Nothing, Nothing, mContact, mCompany, mGroup, Me.PreferencesNetwork, Me.Preferences_Entity, 0, 0, 0)
                 cForm.ShowDialog()
+                cForm.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
@@ -1992,7 +1996,7 @@ Public Class frmSubEntityItemEditGallanex
                     Next
             End Select
         Catch ex As Exception
-            LogError.Write(ex.InnerException, "CalculateMathFunctions: " & ex.Message)
+            LogError.Write(ex, "CalculateMathFunctions: " & ex.Message)
         End Try
     End Sub
     ''' <summary>
