@@ -947,13 +947,9 @@ Public Class frmSubEntityItemEditGallanex
                     End Select
                 End If
                 If DialogResult = Windows.Forms.DialogResult.Cancel Then
+                    ' The close events of a cancel are raised by FormClosing once the cancel is
+                    ' confirmed.
                     e.Cancel = False
-                    RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
-                    Dim ea As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
-                    RaiseEvent EventFormClose(Me, ea)
-                    ' EventFormClose handlers can keep the form open by setting Cancel on the
-                    ' event args.
-                    e.Cancel = ea.Cancel
 
                     SaveLocation()
 
@@ -1033,6 +1029,12 @@ Public Class frmSubEntityItemEditGallanex
             If DR = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 DialogResult = Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
+                Dim closeArgs As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
+                RaiseEvent EventFormClose(Me, closeArgs)
+                ' EventFormClose handlers can keep the form open by setting Cancel on the
+                ' event args.
+                e.Cancel = closeArgs.Cancel
                 Dim ea As New Gallanex.Common.Classes.CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 ' The sender is the current record, not the form.
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, ea)
@@ -1187,7 +1189,8 @@ Public Class frmSubEntityItemEditGallanex
                 Next
             End If
         Catch ex As Act.Framework.MutableEntities.MutableEntityMetaDataArgumentException
-            CObj(cControl).ReadOnly = False
+            ' A read-only field can't be bound, so its control is made read-only.
+            CObj(cControl).ReadOnly = True
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try
@@ -1576,6 +1579,7 @@ Public Class frmSubEntityItemEditGallanex
                 Catch ex As Exception
                     LogError.Write(ex, "ToolKitDesigner.ShowDialog")
                 End Try
+                designer.Dispose()
 
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(EntityName)
                 EntityDescriptor = CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName)
@@ -1877,6 +1881,7 @@ Public Class frmSubEntityItemEditGallanex
                 Dim package As Gallanex.Common.DocEngine.frmDialogPrintEntity = New Gallanex.Common.DocEngine.frmDialogPrintEntity(CType(HostApplication, Act.UI.ActApplication), HostFramework, EntityViewMode, EntityTabMode, ACTData.ACTTableName.TBL_CUSTOM, "", Nothing, EntityBindingSource.Current, EntityManager, ParentEntityItem, ParentEntityManager, recipientContactList, recipientEntityManager, Nothing, Nothing, CurrentContact, CurrentCompany, CurrentGroup, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
 
                 package.ShowDialog()
+                package.Dispose()
 
             End If
         Catch ex As Exception
