@@ -510,8 +510,8 @@ Public Class frmSubEntityItemEditGallanexProducts
     End Sub
 
     ''' <summary>
-    ''' Refreshes only controls placed directly on the form. SetValues does not descend into
-    ''' containers, so fields inside panels are not reloaded when the position changes.
+    ''' Refreshes every bound control. SetValues descends into containers, so fields inside panels
+    ''' are reloaded when the position changes.
     ''' </summary>
     Private Sub EntityBinding_CurrentChanged() Handles _EntityBindingSource.CurrentChanged
         Try
@@ -910,8 +910,7 @@ Public Class frmSubEntityItemEditGallanexProducts
     End Sub
 
     ''' <summary>
-    ''' Runs once per layout. BindControl recurses into containers, but the SetValues pass covers
-    ''' only top-level controls.
+    ''' Runs once per layout. BindControl and the SetValues pass both recurse into containers.
     ''' </summary>
     Sub SetBinding()
         Try
@@ -999,6 +998,12 @@ Public Class frmSubEntityItemEditGallanexProducts
         Catch ex As Exception
             LogError.Write(ex, "LoadValues")
         End Try
+
+        If cControl.HasChildren Then
+            For Each cChildControl As Control In cControl.Controls
+                SetValues(cChildControl)
+            Next
+        End If
     End Sub
 
     ''' <summary>
@@ -1124,9 +1129,9 @@ Public Class frmSubEntityItemEditGallanexProducts
     End Function
 
     ''' <summary>
-    ''' Writes one control's value into the current item. It does not recurse, so SaveChanges saves
-    ''' only controls placed directly on the form. Errors are shown to the user but not rethrown, so
-    ''' SaveChanges still updates the item even when one field failed.
+    ''' Writes a control's value, and those of the controls it contains, into the current item.
+    ''' Errors are shown to the user but not rethrown, so SaveChanges still updates the item even
+    ''' when one field failed.
     ''' </summary>
     Private Sub SaveValues(ByVal cControl As Control)
         Try
@@ -1184,6 +1189,12 @@ Public Class frmSubEntityItemEditGallanexProducts
             ' The table name is removed from the message text before it is shown.
             MessageBox.Show(ex.Message.Replace("TBL_PRODUCTSERVICE", ""), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+
+        If cControl.HasChildren Then
+            For Each cChildControl As Control In cControl.Controls
+                SaveValues(cChildControl)
+            Next
+        End If
     End Sub
 
     ''' <summary>
