@@ -916,15 +916,10 @@ Public Class frmSubEntityItemEditGallanexOpps
             End If
 
 
-            ' Cancel closes without running FormClose formulas. Subscribers of EventFormClose can
-            ' keep the window open by setting Cancel on the arguments.
+            ' Cancel closes without running FormClose formulas. Its close events are raised by
+            ' FormClosing once the cancel is confirmed.
             If Me.DialogResult = DialogResult.Cancel Then
                 e.Cancel = False
-
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
-                Dim GallanexEvent As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Me.Preferences_Entity)
-                RaiseEvent EventFormClose(Me, GallanexEvent)
-                e.Cancel = GallanexEvent.Cancel
 
                 Exit Sub
             ElseIf Me.DialogResult = DialogResult.OK Then
@@ -1012,6 +1007,13 @@ Public Class frmSubEntityItemEditGallanexOpps
             If result = DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = DialogResult.Cancel
+
+                ' Subscribers of EventFormClose can keep the window open by setting Cancel on the
+                ' arguments.
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New System.EventArgs)
+                Dim CloseEvent As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Me.Preferences_Entity)
+                RaiseEvent EventFormClose(Me, CloseEvent)
+                e.Cancel = CloseEvent.Cancel
 
                 Dim GallanexEvent As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
 
