@@ -923,11 +923,8 @@ Public Class frmSubEntityItemEditGallanex
                 e.Cancel = True
                 Exit Sub
             ElseIf (Me.DialogResult = DialogResult.Cancel) Then
+                ' The close events of a cancel are raised by FormClosing once it is confirmed.
                 e.Cancel = False
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
-                Dim iEntityItemArgs As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Me.Preferences_Entity)
-                RaiseEvent EventFormClose(Me, iEntityItemArgs)
-                e.Cancel = iEntityItemArgs.Cancel
                 Exit Sub
             ElseIf (Me.DialogResult = DialogResult.OK) Then
                 e.Cancel = False
@@ -1007,6 +1004,10 @@ Public Class frmSubEntityItemEditGallanex
             If myResult = Windows.Forms.DialogResult.Yes Then
                 e.Cancel = False
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
+                Dim iEntityItemArgs As CustomEntityItemEventArgs = New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Me.Preferences_Entity)
+                RaiseEvent EventFormClose(Me, iEntityItemArgs)
+                e.Cancel = iEntityItemArgs.Cancel
                 Dim ea As New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing)
                 ' The sender is the current item, not the form.
                 RaiseEvent CustomSubEntityCancel(EntityBindingSource.Current, ea)
@@ -1185,8 +1186,9 @@ Public Class frmSubEntityItemEditGallanex
 
 
         Catch ex As MutableEntities.MutableEntityMetaDataArgumentException
-            ' Set late-bound, so the control type must expose a ReadOnly property.
-            CObj(cControl).ReadOnly = False
+            ' A read-only field can't be bound, so its control is made read-only. Set late-bound,
+            ' so the control type must expose a ReadOnly property.
+            CObj(cControl).ReadOnly = True
 
         Catch ex As Exception
 
@@ -1635,6 +1637,7 @@ Public Class frmSubEntityItemEditGallanex
                 Catch ex As Exception
                     LogError.Write(ex, "ToolKitDesigner.ShowDialog")
                 End Try
+                DesignerShell.Dispose()
                 ' Reloaded so formula and layout edits made in the designer apply without
                 ' reopening the form.
                 oDSMathFunctions = PreferencesNetwork.GetMathFunctionsDataSet(EntityName)
@@ -1974,6 +1977,7 @@ Public Class frmSubEntityItemEditGallanex
 
 
                 dialogPrint.ShowDialog()
+                dialogPrint.Dispose()
             End If
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")

@@ -409,14 +409,8 @@ Partial Public Class frmSubEntityItemEditGallanex
                 e.Cancel = True
                 Exit Sub
             ElseIf DialogResult = DialogResult.Cancel Then
+                ' The close events of a cancel are raised by FormClosing once it is confirmed.
                 e.Cancel = False
-                ' ********** Raise a shoing form event. **********
-                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
-                ' The caller's answer in ea.Cancel decides whether the close goes ahead.
-                Dim ea As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName,
-                                              EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
-                RaiseEvent EventFormClose(Me, ea)
-                e.Cancel = ea.Cancel
             ElseIf SaveChanges() Then
                 e.Cancel = False
                 ' ********** Raise a shoing form event. **********
@@ -471,6 +465,12 @@ Partial Public Class frmSubEntityItemEditGallanex
             If DR = DialogResult.Yes Then
                 e.Cancel = False
                 DialogResult = DialogResult.Cancel
+                RaiseEvent frmSubEntityItemEditGallanexClose(Me, New EventArgs)
+                ' The caller's answer in closeArgs.Cancel decides whether the close goes ahead.
+                Dim closeArgs As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName,
+                                              EntityManager, EntityBindingSource, Nothing, Preferences_Entity)
+                RaiseEvent EventFormClose(Me, closeArgs)
+                e.Cancel = closeArgs.Cancel
                 Dim ea As New CustomEntityItemEventArgs(CType(EntityBindingSource.Current, CustomSubEntityGallanex), ParentEntityItem, EntityName,
                                               EntityManager, EntityBindingSource, Nothing, Nothing)
                 ' The sender here is the current item, not the form.

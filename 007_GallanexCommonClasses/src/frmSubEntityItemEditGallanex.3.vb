@@ -253,8 +253,8 @@ Partial Public Class frmSubEntityItemEditGallanex
             End If
 
         Catch ex As MutableEntityMetaDataArgumentException
-            ' Metadata errors make the control editable. Its children are not visited after this.
-            CObj(cControl).ReadOnly = False
+            ' Metadata errors make the control read-only. Its children are not visited after this.
+            CObj(cControl).ReadOnly = True
         Catch ex As Exception
             LogError.Write(ex, "SetBinding")
         End Try

@@ -266,6 +266,7 @@ Partial Public Class frmSubEntityItemEditGallanex
             Catch ex As Exception
                 LogError.Write(ex, "OpenDesigner")
             End Try
+            oDesigner.Dispose()
 
             ' Any other designer error is logged by the inner catch, and the form still
             ' closes here.

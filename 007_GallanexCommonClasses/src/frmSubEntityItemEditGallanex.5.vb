@@ -183,6 +183,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                 Dim oFrmPrint As New Gallanex.Common.DocEngine.frmDialogPrintEntity(Me.HostFramework, Me.EntityViewMode, Me.EntityTabMode, "10", String.Empty, EntityGridEx.GetRow.DataRow.Row, EntityBindingSource.Current, EntityManager, ParentEntityItem, ParentEntityManager, oEntityList, oEntityManager, Nothing, Nothing, oContact, oCompany, oGroup, PreferencesNetwork, Preferences_Entity, 0, 0, 0)
 
                 oFrmPrint.ShowDialog()
+                oFrmPrint.Dispose()
             Else
 
                 'Set the margins
