@@ -115,12 +115,14 @@ Partial Public Class CustomSubEntity
 						Select Case cDescriptor.ACTFieldType
 							Case FieldDataType.RichText
 								If Not (TryCast(cDescriptor, CustomEntityFieldDescriptor).Alias Is Nothing) Then
-									' Rich text is written without checking that the column
-									' exists. A missing column raises, and the outer Catch logs it
-									' and stops the remaining fields.
-									cRow(EntityName & cDescriptor.Alias) = RTF.ConvertRTFtoTXT(CType(TryCast(cDescriptor, CustomEntityFieldDescriptor).GetValue(cSubEntityItem), String), RTFBox)
+									' Rich text is written only when the column exists.
+									If cRow.Table.Columns(EntityName & cDescriptor.Alias) IsNot Nothing Then
+										cRow(EntityName & cDescriptor.Alias) = RTF.ConvertRTFtoTXT(CType(TryCast(cDescriptor, CustomEntityFieldDescriptor).GetValue(cSubEntityItem), String), RTFBox)
+									End If
 								Else
-									cRow(EntityName & cDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(CType(TryCast(cDescriptor, CustomEntityFieldDescriptor).GetValue(cSubEntityItem), String), RTFBox)
+									If cRow.Table.Columns(EntityName & cDescriptor.DisplayName) IsNot Nothing Then
+										cRow(EntityName & cDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(CType(TryCast(cDescriptor, CustomEntityFieldDescriptor).GetValue(cSubEntityItem), String), RTFBox)
+									End If
 								End If
 							Case Else
 								If Not (TryCast(cDescriptor, CustomEntityFieldDescriptor).Alias Is Nothing) Then
@@ -248,7 +250,7 @@ Partial Public Class CustomSubEntity
 													Dim cSortCriteria As SortCriteria() = Nothing
 													Dim sParentEntityID As String = Convert.ToString(cParentEntityIndex.GetValue(cSubEntityItem))
 													Dim cFilterCriteria(0) As IFilterCriteria
-													' Any failure from here on is swallowed, including a
+													' Any failure from here on is logged, including a
 													' malformed parent ID string or a rethrow from the
 													' field loop below. The parent columns then stay as
 													' they were.
@@ -300,7 +302,7 @@ Partial Public Class CustomSubEntity
 															Next
 														End If
 													Catch ex As Exception
-
+														Gallanex.Common.Utilities.LogError.Write(ex, "PopulateCustomSubEntityGallanexRowGridEx")
 													End Try
 
 												End If
