@@ -357,12 +357,14 @@ Partial Public Class CustomSubEntity
                         Select Case cFieldDescriptor.ACTFieldType
                             Case Act.Framework.Database.FieldDataType.RichText
                                 If cFieldDescriptor.Alias IsNot Nothing Then
-                                    ' Unlike the Case Else branch, the column must already exist
-                                    ' here. Otherwise the indexer throws, and the outer handler
-                                    ' logs the error and skips the remaining fields of this item.
-                                    cRow(EntityName & cFieldDescriptor.Alias) = RTF.ConvertRTFtoTXT(cFieldDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    ' As in the Case Else branch, only a column that exists is written.
+                                    If Not cRow.Table.Columns((EntityName & cFieldDescriptor.Alias)) Is Nothing Then
+                                        cRow(EntityName & cFieldDescriptor.Alias) = RTF.ConvertRTFtoTXT(cFieldDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 Else
-                                    cRow(EntityName & cFieldDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(cFieldDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    If Not cRow.Table.Columns((EntityName & cFieldDescriptor.DisplayName)) Is Nothing Then
+                                        cRow(EntityName & cFieldDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(cFieldDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 End If
                             Case Else
                                 If cFieldDescriptor.Alias IsNot Nothing Then

@@ -100,9 +100,8 @@ Partial Public Class CustomSubEntity
                                             Convert.ToString(ParentEntityIDFieldDescriptor.GetValue(cSubEntityItem))
                         Dim filters_Ch(0) As IFilterCriteria
                         Try
-                          ' Text that is not a GUID throws here and is caught by the
-                          ' empty handler below, so the parent columns stay as they
-                          ' were.
+                          ' Text that is not a GUID throws here and is logged by the
+                          ' handler below, so the parent columns stay as they were.
                           Dim ParentEntityID = New System.Guid(s_ParentEntityID)
                           filters_Ch(0) =
                             Gallanex.Common.Classes.CustomSubEntity.FilterCriteria(cParentEntityManager,
@@ -141,9 +140,9 @@ Partial Public Class CustomSubEntity
                                       End If
                                     End If
                                   Catch exi As Exception
-                                    ' The rethrow lands in the empty handler of the
-                                    ' parent lookup, so the remaining parent fields are
-                                    ' skipped.
+                                    ' The rethrow lands in the handler of the parent
+                                    ' lookup, which logs it; the remaining parent fields
+                                    ' are skipped.
                                     Throw
                                   End Try
                                 Next
@@ -151,7 +150,7 @@ Partial Public Class CustomSubEntity
                             Next
                           End If
                         Catch ex As Exception
-
+                          Gallanex.Common.Utilities.LogError.Write(ex, "PopulateCustomSubEntityGallanexRowGridEx")
                         End Try
                       End If
                     End If
