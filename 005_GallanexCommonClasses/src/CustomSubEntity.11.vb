@@ -397,16 +397,18 @@ Partial Public Class CustomSubEntity
                         Select Case FD.ACTFieldType
 
                             ' RTF values are stored as plain text converted through the given
-                            ' RichTextBox. Unlike the other branch, the column is not checked
-                            ' first: a missing column ends the loop through the outer handler,
-                            ' and later fields stay unset.
+                            ' RichTextBox, only in a column that exists.
                             Case FieldDataType.Rtf
 
                                 'Convert the RTF content into txt und put into the grid
                                 If FD.Alias IsNot Nothing Then
-                                    cRow(EntityName + FD.Alias) = RTF.ConvertRTFtoTXT(FD.GetValue(cSubEntityItem), RTFBox)
+                                    If Not cRow.Table.Columns(EntityName + FD.Alias) Is Nothing Then
+                                        cRow(EntityName + FD.Alias) = RTF.ConvertRTFtoTXT(FD.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 Else
-                                    cRow(EntityName + FD.DisplayName) = RTF.ConvertRTFtoTXT(FD.GetValue(cSubEntityItem), RTFBox)
+                                    If Not cRow.Table.Columns(EntityName + FD.DisplayName) Is Nothing Then
+                                        cRow(EntityName + FD.DisplayName) = RTF.ConvertRTFtoTXT(FD.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 End If
 
                             Case Else

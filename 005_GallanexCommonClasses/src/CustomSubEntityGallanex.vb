@@ -184,10 +184,9 @@ Partial Public Class CustomSubEntity
                                                                             End If
                                                                         End If
                                                                     Catch ex As Exception
-                                                                        ' This rethrow is caught by the Try around the
-                                                                        ' parent lookup, which does nothing with it, so a
-                                                                        ' failing parent field ends the lookup quietly and
-                                                                        ' leaves the remaining parent columns unfilled.
+                                                                        ' This rethrow is caught and logged by the Try around
+                                                                        ' the parent lookup, so a failing parent field ends the
+                                                                        ' lookup and leaves the remaining parent columns unfilled.
                                                                         Throw
                                                                     End Try
                                                                 Next vField
@@ -197,7 +196,7 @@ Partial Public Class CustomSubEntity
                                                     End If
 
                                                 Catch ex As Exception
-
+                                                    Gallanex.Common.Utilities.LogError.Write(ex, "PopulateCustomSubEntityGallanexRowGridEx")
                                                 End Try
                                             End If
 

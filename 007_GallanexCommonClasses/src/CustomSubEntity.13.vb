@@ -182,12 +182,14 @@ Partial Public Class CustomSubEntity
                         Select Case cDescriptor.ACTFieldType
                             Case FieldDataType.Memo
                                 If cDescriptor.Alias IsNot Nothing Then
-                                    ' Memo columns are written without checking that the column
-                                    ' exists. A missing column throws to the outer catch, which
-                                    ' also skips all remaining fields.
-                                    cRow.Item(EntityName + cDescriptor.Alias) = RTF.ConvertRTFtoTXT(cDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    ' Memo columns are written only when the column exists.
+                                    If cRow.Table.Columns.Item(EntityName + cDescriptor.Alias) IsNot Nothing Then
+                                        cRow.Item(EntityName + cDescriptor.Alias) = RTF.ConvertRTFtoTXT(cDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 Else
-                                    cRow.Item(EntityName + cDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(cDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    If cRow.Table.Columns.Item(EntityName + cDescriptor.DisplayName) IsNot Nothing Then
+                                        cRow.Item(EntityName + cDescriptor.DisplayName) = RTF.ConvertRTFtoTXT(cDescriptor.GetValue(cSubEntityItem), RTFBox)
+                                    End If
                                 End If
                             Case Else
                                 If cDescriptor.Alias IsNot Nothing Then

@@ -152,9 +152,9 @@ Partial Public Class CustomSubEntity
                                                                            End If
                                                                        Catch ex As Exception
                                                                            ' This rethrow lands in the catch after the parent
-                                                                           ' lookup, which discards it, so one failing parent
-                                                                           ' field stops the remaining parent columns from
-                                                                           ' being filled for this row.
+                                                                           ' lookup, which logs it; one failing parent field
+                                                                           ' stops the remaining parent columns from being
+                                                                           ' filled for this row.
                                                                            Throw
                                                                        End Try
                                                                    Next
@@ -164,7 +164,7 @@ Partial Public Class CustomSubEntity
                                                        End If
                                                        '*********************************************************************************************************************************************************************************************************************************************
                                                    Catch ex As Exception
-                                                       'no luck can't get them, you are SOOL
+                                                       LogError.Write(ex, "PopulateCustomSubEntityGallanexRowGridEx")
                                                    End Try
                                                End If
                                            End If
