@@ -30,9 +30,8 @@ Partial Public Class CustomSubEntity
       Zip.ZipUtil.UnZipFiles(ZipFilePathAndName, tempFolderRoot, Password, False)
       Dim ToReadPath As String = String.Empty
       For Each fi1 As System.IO.FileInfo In TempFolder.GetFiles("*.dtb")
-        ' Only the import name is upper-cased here; the file name side is compared as
-        ' JustFileNameNoExt returns it.
-        If ImportTableName.ToUpper = Computer.JustFileNameNoExt(fi1.FullName) Then
+        ' Both the import name and the file name are upper-cased before they are compared.
+        If ImportTableName.ToUpper = Computer.JustFileNameNoExt(fi1.FullName).ToUpper Then
           ToReadPath = fi1.FullName
           Exit For
         End If
@@ -58,11 +57,10 @@ Partial Public Class CustomSubEntity
         NewTable = HostFramework.CustomEntities.GetCustomEntityDescriptor(NewTableName)
       End If
 
-      ' This copy does not overwrite, so an existing file of that name raises an IOException that
-      ' reaches the caller.
+      ' An existing file of that name is replaced only when Overwrite is set.
       Dim JpgPath As String = tempFolderRoot & Computer.JustFileNameNoExt(ToReadPath) & ".JPG"
-      If System.IO.File.Exists(JpgPath) Then
-        System.IO.File.Copy(JpgPath, PreferenceFolderShared & NewTable.Name & ".JPG")
+      If System.IO.File.Exists(JpgPath) AndAlso (Overwrite OrElse Not System.IO.File.Exists(PreferenceFolderShared & NewTable.Name & ".JPG")) Then
+        System.IO.File.Copy(JpgPath, PreferenceFolderShared & NewTable.Name & ".JPG", True)
       End If
       ' A package holds a table's files in one of two layouts. Either they sit in a subfolder
       ' named after the table, or they sit beside the .dtb, prefixed with the table name (the Else
@@ -154,9 +152,9 @@ Partial Public Class CustomSubEntity
           If fileTypeTOOL And fi1.Name.ToUpper.Contains(".Toolbar.XML".ToUpper) Then blnSpecialFileToCopy = True
           If blnSpecialFileToCopy Then
             If DestinationFilePath.ToUpper.EndsWith(NewTable.Name.ToUpper & ".JPG") Then
-              ' In this layout, the table's picture is written as projects.JPG in the preferences
-              ' root, not under the new table's name.
-              System.IO.File.Copy(originalDTBFilePath, PreferenceFolderShared & "projects.JPG", True)
+              ' In this layout, the table's picture is written under the new table's name in the
+              ' preferences root.
+              System.IO.File.Copy(originalDTBFilePath, PreferenceFolderShared & NewTable.Name & ".JPG", True)
             ElseIf System.IO.File.Exists(DestinationFilePath) Then
               If Overwrite Then
                 System.IO.File.Copy(originalDTBFilePath, DestinationFilePath, True)
