@@ -432,9 +432,9 @@ Partial Public Class CustomSubEntity
             Dim strDTBFile As String = String.Empty
             For Each File As System.IO.FileInfo In dir.GetFiles("*.DTB")
                 ' The export writes <name>.DTB: the pattern takes its extension as written (a case-sensitive
-                ' file system needs it so). The table name is compared in upper case, and only the first
+                ' file system needs it so). Both names are compared in upper case, and only the first
                 ' matching file is used.
-                If ImportTableName.ToUpper = Computer.JustFileNameNoExt(File.FullName) Then
+                If ImportTableName.ToUpper = Computer.JustFileNameNoExt(File.FullName).ToUpper Then
                     strDTBFile = File.FullName
                     Exit For
                 End If
