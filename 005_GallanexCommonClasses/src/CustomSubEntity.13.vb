@@ -445,7 +445,7 @@ Partial Public Class CustomSubEntity
             Gallanex.Common.Utilities.Zip.ZipUtil.UnZipFiles(ZipFilePathAndName, NewFolder, Password, False)
             Dim Table4Import As String = String.Empty
             For Each FileInfo In DirectoryInfo.GetFiles("*.dtb")
-                If ImportTableName.ToUpper = Gallanex.Common.Utilities.Computer.JustFileNameNoExt(FileInfo.FullName) Then
+                If ImportTableName.ToUpper = Gallanex.Common.Utilities.Computer.JustFileNameNoExt(FileInfo.FullName).ToUpper Then
                     Table4Import = FileInfo.FullName
                     Exit For
                 End If

@@ -515,7 +515,7 @@ Partial Class CustomSubEntity
       'get all DTB files in the folder default.dtb, valuesone.dtb, time zones.dtb etc
       Dim strDtbFileName As String = String.Empty
       For Each filedtbstart As System.IO.FileInfo In diStempFolder.GetFiles("*.dtb")
-        If ImportTableName.ToUpper = JustFileNameNoExt(filedtbstart.FullName) Then
+        If ImportTableName.ToUpper = JustFileNameNoExt(filedtbstart.FullName).ToUpper Then
           strDtbFileName = filedtbstart.FullName
           Exit For 'Found the correct dtb file
         End If
