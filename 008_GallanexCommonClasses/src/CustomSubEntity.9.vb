@@ -55,7 +55,7 @@ Partial Public Class CustomSubEntity
             Next
 
             ' The second pass fills any places left under the cap with writable fields of the
-            ' three field types listed below.
+            ' three field types listed below that the first pass did not take.
             For Each lCustomProperty As CustomEntityFieldDescriptor In EntityManager.GetFieldDescriptors
                 If nCounter >= 10 Then Continue For
                 If lCustomProperty.Alias Is Nothing Then Continue For
@@ -64,7 +64,7 @@ Partial Public Class CustomSubEntity
                     Case "ChildEntityID".ToUpper, "ChildEntityName".ToUpper
                     Case "ParentEntityID".ToUpper, "ParentEntityName".ToUpper
                     Case Else
-                        If lCustomProperty.IsReadOnly = False Then
+                        If lCustomProperty.IsReadOnly = False AndAlso Not lCustomProperty.DisplayName.ToUpper.Contains(EntityManager.ManagedEntity.Name.ToUpper) Then
                             Select Case lCustomProperty.ACTFieldType
                                 Case CType(1, FieldDataType), CType(8, FieldDataType), CType(10, FieldDataType)
                                     GridExFunctions.GridExColumnCreate(GridEx, lCustomProperty.ACTFieldType, EntityManager.ManagedEntity.Name, lCustomProperty.DisplayName, lCustomProperty.Alias, lCustomProperty.DisplayName, lVisible)
@@ -211,16 +211,16 @@ Partial Public Class CustomSubEntity
                             IsType = "System.Boolean"
                     End Select
 
+                    If EntityManager.ManagedEntity.Name.ToUpper() + " " + EntityManager.ManagedEntity.Name.ToUpper() + "ID" = cProdColName_Temp.ToUpper _
+                    Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "MANAGEUSERID") = cProdColName_Temp.ToUpper _
+                    Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "CREATEUSERID") = cProdColName_Temp.ToUpper _
+                    Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "EDITUSERID") = cProdColName_Temp.ToUpper Then
+                        IsType = "System.String"
+                    End If
                     ' DataColumnCollection lookups fall back to a case-insensitive match, so
                     ' the upper-cased name still finds the column added under its mixed-case
                     ' name.
                     If IsType <> dt.Columns(cProdColName_Temp.ToString.ToUpper).DataType.FullName Then
-                        If EntityManager.ManagedEntity.Name.ToUpper() + " " + EntityManager.ManagedEntity.Name.ToUpper() + "ID" = cProdColName_Temp.ToUpper _
-                        Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "MANAGEUSERID") = cProdColName_Temp.ToUpper _
-                        Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "CREATEUSERID") = cProdColName_Temp.ToUpper _
-                        Or (EntityManager.ManagedEntity.Name.ToUpper() + " " + "EDITUSERID") = cProdColName_Temp.ToUpper Then
-                            IsType = "System.String"
-                        End If
                         ' Removing and re-adding drops any values already in the column and
                         ' moves it to the end of the column order.
                         dt.Columns.Remove((cProdColName_Temp.ToString()).ToUpper())
