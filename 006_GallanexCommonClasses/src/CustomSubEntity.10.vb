@@ -359,7 +359,8 @@ Partial Public Class CustomSubEntity
 
                             Case Else
 
-                                If Not cFieldDescriptor.IsReadOnly Then
+                                ' Fields the first pass took are not added again.
+                                If Not cFieldDescriptor.IsReadOnly AndAlso Not cFieldDescriptor.DisplayName.ToUpper.Contains(EntityManager.ManagedEntity.Name.ToUpper) Then
 
                                     ' Only text, number and date-time fields count toward the
                                     ' cap in this pass.

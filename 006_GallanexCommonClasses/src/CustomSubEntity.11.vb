@@ -101,12 +101,12 @@ Partial Public Class CustomSubEntity
                     ' column and move it to the end of the column list. This step must therefore
                     ' run before rows are filled. The lookup by the upper-cased name works because
                     ' DataTable column names match case-insensitively.
+                    ' The ID and user columns added at the top are always kept as String,
+                    ' whatever type the field descriptor reports.
+                    If EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper + "ID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "MANAGEUSERID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "CREATEUSERID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "EDITUSERID" = fieldAliasName.ToUpper Then
+                        sType = "System.String"
+                    End If
                     If sType <> dt.Columns(fieldAliasName.ToString.ToUpper).DataType.FullName Then
-                        ' The ID and user columns added at the top are always kept as String,
-                        ' whatever type the field descriptor reports.
-                        If EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper + "ID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "MANAGEUSERID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "CREATEUSERID" = fieldAliasName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " " + "EDITUSERID" = fieldAliasName.ToUpper Then
-                            sType = "System.String"
-                        End If
                         dt.Columns.Remove(fieldAliasName.ToString.ToUpper)
                         dt.Columns.Add(fieldAliasName, System.Type.GetType(sType))
                     End If
