@@ -356,11 +356,12 @@ Partial Public Class CustomSubEntity
                             Case "ColorInList".ToUpper(), "PositionInList".ToUpper(), "ChildEntityID".ToUpper(), "ChildEntityName".ToUpper(), "ParentEntityID".ToUpper(), "ParentEntityName".ToUpper()
                                 'do nothing these should not be visible
                             Case Else
-                                If cDesc.IsReadOnly = False Then
+                                If cDesc.IsReadOnly = False AndAlso Not cDesc.DisplayName.ToUpper().Contains(EntityManager.ManagedEntity.Name.ToUpper()) Then
 
                                     Select Case cDesc.ACTFieldType
                                         ' The second pass fills the remaining slots with writable
-                                        ' fields of types 1, 8 and 10 only, in descriptor order.
+                                        ' fields of types 1, 8 and 10 only, in descriptor order,
+                                        ' that the first pass did not take.
                                         Case CType(1, FieldDataType), CType(8, FieldDataType), CType(10, FieldDataType)
                                             Gallanex.Common.GridEx.GridExFunctions.GridExColumnCreate(GridEx, cDesc.ACTFieldType, EntityManager.ManagedEntity.Name, _
                                                                                                                              cDesc.DisplayName, cDesc.Alias, cDesc.DisplayName, lVisible)

@@ -107,14 +107,14 @@ Partial Public Class CustomSubEntity
                     ' mismatch, the column is removed and added again with the mapped type.
                     ' That drops any values it held and moves it to the end of the column
                     ' order.
+                    If ((EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper & "ID") = ColumnName.ToUpper _
+                        Or (EntityManager.ManagedEntity.Name.ToUpper & " MANAGEUSERID") = ColumnName.ToUpper _
+                        Or (EntityManager.ManagedEntity.Name.ToUpper & " CREATEUSERID") = ColumnName.ToUpper _
+                        Or (EntityManager.ManagedEntity.Name.ToUpper & " EDITUSERID") = ColumnName.ToUpper) Then
+                        dtFound = "System.String" 'Other datatype
+                    End If
                     If dtFound <> dt.Columns(ColumnName.ToString.ToUpper).DataType.FullName Then
                         'Remove the column
-                        If ((EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper & "ID") = ColumnName.ToUpper _
-                            Or (EntityManager.ManagedEntity.Name.ToUpper & " MANAGEUSERID") = ColumnName.ToUpper _
-                            Or (EntityManager.ManagedEntity.Name.ToUpper & " CREATEUSERID") = ColumnName.ToUpper _
-                            Or (EntityManager.ManagedEntity.Name.ToUpper & " EDITUSERID") = ColumnName.ToUpper) Then
-                            dtFound = "System.String" 'Other datatype
-                        End If
                         dt.Columns.Remove(ColumnName.ToString.ToUpper)
                         dt.Columns.Add(ColumnName, System.Type.GetType(dtFound))
                     End If

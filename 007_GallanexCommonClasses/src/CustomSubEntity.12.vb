@@ -311,12 +311,12 @@ Partial Public Class CustomSubEntity
           End Select
           ' Name lookups in a DataColumnCollection ignore case, so the upper-cased name finds
           ' the same column as sColumnName.
+          ' If a field's column name coincides with one of the four columns added at the top,
+          ' it stays String whatever the field type says.
+          If EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper & "ID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " MANAGEUSERID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " CREATEUSERID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " EDITUSERID" = sColumnName.ToUpper Then
+            sDataType = "System.String"
+          End If
           If Not sDataType = dt.Columns(sColumnName.ToString.ToUpper).DataType.FullName Then
-            ' If a field's column name coincides with one of the four columns added at the top,
-            ' it stays String whatever the field type says.
-            If EntityManager.ManagedEntity.Name.ToUpper & " " & EntityManager.ManagedEntity.Name.ToUpper & "ID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " MANAGEUSERID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " CREATEUSERID" = sColumnName.ToUpper Or EntityManager.ManagedEntity.Name.ToUpper & " EDITUSERID" = sColumnName.ToUpper Then
-              sDataType = "System.String"
-            End If
             ' Removing and re-adding the column discards any values already in it and moves it
             ' to the end of the column list.
             dt.Columns.Remove(sColumnName.ToString.ToUpper)
