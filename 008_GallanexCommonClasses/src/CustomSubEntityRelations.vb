@@ -257,6 +257,7 @@ Partial Public Class CustomSubEntityRelations
 
                 For Each Activity As Activity In ActivityList
                     Dim intActivityBillableIncrement As Decimal = 0.0
+                    intActivityBillableIncrement = CDec(getActivityExtendedValue(HostFramework, EntityDataMode, "Activity Billable Increment", Activity, EntityManagerExtended, EntityManagerRelation))
 
                     For Each Obj As ObjectNamed In ObjectNamed
 
@@ -1222,11 +1223,12 @@ Partial Public Class CustomSubEntityRelations
                         ' answered Yes.
                         frmWelcomeExtendeTableDialogResult = DialogResult.Yes
                     End If
+                    frmWelcomeExtendeTable.Dispose()
 
                     If frmWelcomeExtendeTableDialogResult = DialogResult.Yes Then
 
-                        CustomSubEntityRelations.addRelationTable(HostFramework)
-                        CustomSubEntityRelations.addExtendedActivityTable(HostFramework)
+                        If Not CustomSubEntityRelations.addRelationTable(HostFramework) Then Return False
+                        If Not CustomSubEntityRelations.addExtendedActivityTable(HostFramework) Then Return False
 
                         If InstallProjectTable Then
 
@@ -1411,7 +1413,9 @@ Partial Public Class CustomSubEntityRelations
             ElseIf frmEntityPickerDialogResult = DialogResult.Abort Then
                 MessageBox.Show("Not implemented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            frmEntityPicker.Dispose()
         End If
+        Return drowRelation IsNot Nothing
     End Function
 
     Public Shared Function UpdateActivityExtendedFields(ByVal HostFramework As ActFramework, ByVal Activity As Activity) As Boolean
