@@ -1680,12 +1680,13 @@ Public Class CustomSubEntityRelations
                 Else
                     dr = DialogResult.Yes
                 End If
+                frmWelcome.Dispose()
 
                 If dr = Windows.Forms.DialogResult.Yes Then
-                    ' The results are not checked. Each call returns True when its table
-                    ' already exists, so a partly installed database is completed here.
-                    addRelationTable(HostFramework)
-                    addExtendedActivityTable(HostFramework)
+                    ' Each call returns True when its table already exists, so a partly
+                    ' installed database is completed here; a table that fails returns False.
+                    If Not addRelationTable(HostFramework) Then Return False
+                    If Not addExtendedActivityTable(HostFramework) Then Return False
 
                     If InstallProjectTable Then
                         ' The template zip is looked up under the host's startup folder. If

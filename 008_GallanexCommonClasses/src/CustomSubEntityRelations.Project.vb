@@ -40,7 +40,7 @@ Partial Public Class CustomSubEntityRelations
 
     ''' <summary>
     ''' Shows the project picker only when the activity has no project link yet, and links the
-    ''' first picked project.
+    ''' first picked project. Returns True when the activity has a project link afterwards.
     ''' </summary>
     Public Shared Function TrackActivityIntoProject(ByVal HostApplication As Object, ByVal HostFramework As ActFramework _
                                         , ByVal EntityDataMode As GallanexEnumorators.EntityDataMode _
@@ -60,7 +60,9 @@ Partial Public Class CustomSubEntityRelations
             ElseIf frmEntityPickerDialogResult = DialogResult.Abort Then
                 MessageBox.Show("Not implemented at this time.", "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+            frmEntityPicker.Dispose()
         End If
+        Return drowRelation IsNot Nothing
     End Function
 
 End Class
