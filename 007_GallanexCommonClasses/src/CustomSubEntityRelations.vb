@@ -814,13 +814,14 @@ Partial Public Class CustomSubEntityRelations
                     dlgResults = FormWelcome.ShowDialog
                 Else : dlgResults = DialogResult.Yes
                 End If
+                FormWelcome.Dispose()
 
                 If dlgResults = DialogResult.Yes Then
                     ' The relation table is created before the extended activity table. Each
                     ' add call returns early if its table already exists, so a partly
-                    ' installed pair is completed.
-                    CustomSubEntityRelations.addRelationTable(HostFramework)
-                    CustomSubEntityRelations.addExtendedActivityTable(HostFramework)
+                    ' installed pair is completed; a table that fails returns False.
+                    If Not CustomSubEntityRelations.addRelationTable(HostFramework) Then Return False
+                    If Not CustomSubEntityRelations.addExtendedActivityTable(HostFramework) Then Return False
                     If InstallProjectTable Then
                         Dim strPathTemplates As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Gallanex Impact V4\\\Gallanex.Templates\CustomView Templates\\"
                         Dim strFileName As String = strPathTemplates & "Project tracking with Activities.zip"
