@@ -44,7 +44,10 @@ Public MustInherit Class PropertyEditorBase
                 IEditorService = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
                 If IEditorService IsNot Nothing Then
                     Dim PropName As String = context.PropertyDescriptor.Name
-                    m_EditControl = GetEditControl(context.Instance, PropName, value)
+                    ' As in GetEditStyle, a CustomPropertyManager instance is passed as its wrapped Obj.
+                    Dim instanceObj As Object = context.Instance
+                    If TypeOf instanceObj Is Gallanex.UI.Designer.CustomPropertyManager Then instanceObj = CType(instanceObj, Gallanex.UI.Designer.CustomPropertyManager).Obj
+                    m_EditControl = GetEditControl(instanceObj, PropName, value)
                     If m_EditControl IsNot Nothing Then
                         ' Reset before showing, so an Escape from an earlier edit does not cancel
                         ' this one.
