@@ -23,7 +23,7 @@ Public MustInherit Class PropertyEditorBase : Inherits UITypeEditor
 #Region "Overridden UITypeEditor methods"
     ''' <summary>
     ''' Both paths return Modal, and any failure is swallowed. This probe passes the wrapped Obj,
-    ''' while EditValue passes context.Instance.
+    ''' as EditValue does.
     ''' </summary>
     Public Overrides Function GetEditStyle(ByVal context As ITypeDescriptorContext) As UITypeEditorEditStyle
         Try
@@ -57,7 +57,9 @@ Public MustInherit Class PropertyEditorBase : Inherits UITypeEditor
 
                     ' Assigning the WithEvents field moves the PreviewKeyDown handler onto this
                     ' new control.
-                    m_EditControl = GetEditControl(context.Instance, PropertyName, value)               ' The control used for editing must be initialized here, when called with an actual property.
+                    Dim obj As System.Object = context.Instance
+                    If TypeOf obj Is Gallanex.UI.Designer.CustomPropertyManager Then obj = CType(obj, Gallanex.UI.Designer.CustomPropertyManager).Obj
+                    m_EditControl = GetEditControl(obj, PropertyName, value)               ' The control used for editing must be initialized here, when called with an actual property.
 
                     If Not m_EditControl Is Nothing Then
                         ' Cleared before showing so an Escape from an earlier edit cannot discard
