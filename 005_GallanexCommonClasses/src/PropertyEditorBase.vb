@@ -59,7 +59,9 @@ Public MustInherit Class PropertyEditorBase
                 If Not IEditorService Is Nothing Then
                     Dim strPropertyName As String = context.PropertyDescriptor.Name
 
-                    m_EditControl = Me.GetEditControl(context.Instance, strPropertyName, value)
+                    Dim myParent As Object = context.Instance
+                    If TypeOf myParent Is Gallanex.UI.Designer.CustomPropertyManager Then myParent = CType(myParent, Gallanex.UI.Designer.CustomPropertyManager).Obj
+                    m_EditControl = Me.GetEditControl(myParent, strPropertyName, value)
                     If Not m_EditControl Is Nothing Then
                         ' Reset on every edit because the same type editor instance can be reused.
                         m_EscapePressed = False

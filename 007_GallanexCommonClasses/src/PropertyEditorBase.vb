@@ -52,7 +52,9 @@ Public MustInherit Class PropertyEditorBase
 
                     If True Then
                         ' Assigning the field rewires PreviewKeyDown to this new control.
-                        m_EditControl = GetEditControl(context.Instance, PropertyName, value)
+                        Dim MyObject As Object = context.Instance
+                        If TypeOf MyObject Is Gallanex.UI.Designer.CustomPropertyManager Then MyObject = CType(MyObject, Gallanex.UI.Designer.CustomPropertyManager).Obj
+                        m_EditControl = GetEditControl(MyObject, PropertyName, value)
                     End If
 
                     If Not m_EditControl Is Nothing Then
