@@ -433,8 +433,9 @@ Public Class DataSchema
 
                             If Not File.Exists(sCEFileName) Then
                                 Try
-                                    Dim bmp As Bitmap = Images.GetEmbeddedBitmap("AUTOMOBILES.bmp")
-                                    bmp.Save(sCEFileName)
+                                    Using bmp As Bitmap = Images.GetEmbeddedBitmap("AUTOMOBILES.bmp")
+                                        bmp.Save(sCEFileName)
+                                    End Using
                                 Catch ex As Exception
                                 End Try
                             End If
