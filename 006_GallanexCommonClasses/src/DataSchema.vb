@@ -307,8 +307,9 @@ Public Class DataSchema
                             ' that file rather than stopping it.
                             If Not System.IO.File.Exists(sPictureFile) Then
                                 Try
-                                    Dim bmp As Bitmap = Gallanex.Common.Utilities.Images.GetEmbeddedBitmap("AUTOMOBILES.bmp")
-                                    bmp.Save(sPictureFile)
+                                    Using bmp As Bitmap = Gallanex.Common.Utilities.Images.GetEmbeddedBitmap("AUTOMOBILES.bmp")
+                                        bmp.Save(sPictureFile)
+                                    End Using
                                 Catch exS As Exception
                                 End Try
 

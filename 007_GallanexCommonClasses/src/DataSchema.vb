@@ -378,6 +378,7 @@ Public Class DataSchema
                                 Try
                                     xmlIcon = Gallanex.Common.Utilities.Images.GetEmbeddedBitmap("AUTOMOBILES.bmp")
                                     xmlIcon.Save(sDefaultBitmapPath)
+                                    xmlIcon.Dispose()
                                 Catch ex As Exception
                                 End Try
                             End If
