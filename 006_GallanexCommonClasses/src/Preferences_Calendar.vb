@@ -1321,10 +1321,8 @@ Public Class Preferences_Calendar
             If row Is Nothing Then
                 Dim ConfigRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow 'column "ID" will be automatically incremented
 
-                ' The new row keeps the name exactly as passed, while lookups trim it. Names
-                ' should be passed without surrounding spaces for later Find calls to match
-                ' this row.
-                ConfigRow("PreferenceName") = AttributeName
+                ' The new row stores the name trimmed, as lookups trim it.
+                ConfigRow("PreferenceName") = AttributeName.Trim
                 ConfigRow("PreferenceValue") = Value
                 ' Uses Tables(0) while the lookups use Tables(ConfigTableName); this assumes
                 ' both are the same table.

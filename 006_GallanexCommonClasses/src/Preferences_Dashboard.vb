@@ -295,7 +295,7 @@ Public Class Preferences_Dashboard
             p_oDRAttribute = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If p_oDRAttribute Is Nothing Then
                 Dim p_odDR As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                p_odDR("PreferenceName") = AttributeName
+                p_odDR("PreferenceName") = AttributeName.Trim
                 p_odDR("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(p_odDR)
                 SaveChanges = True

@@ -708,13 +708,12 @@ Public Class Preferences_GallanexSDK_Custom
 
 
         Try
-            ' The name is trimmed for the lookup only; a new row stores AttributeName exactly as
-            ' passed.
+            ' The name is trimmed for the lookup and for a new row.
             Dim oRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
 
             If oRow Is Nothing Then
                 Dim oNewRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewRow.Item("PreferenceName") = AttributeName
+                oNewRow.Item("PreferenceName") = AttributeName.Trim
                 oNewRow.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oNewRow)
 

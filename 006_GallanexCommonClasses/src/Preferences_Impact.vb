@@ -925,7 +925,7 @@ Public Class Preferences_Impact
             Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If oDataRow Is Nothing Then
                 Dim oNewRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewRow("PreferenceName") = AttributeName
+                oNewRow("PreferenceName") = AttributeName.Trim
                 oNewRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oNewRow)
                 lChangeRequiresSave = True

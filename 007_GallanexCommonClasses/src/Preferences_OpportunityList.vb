@@ -1373,9 +1373,8 @@ Public Class Preferences_OpportunityList
             If dr Is Nothing Then
 
                 Dim r As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow()
-                ' The new row keeps the name as passed, while lookups trim it, so names should
-                ' come without surrounding spaces for later calls to find this row.
-                r("PreferenceName") = AttributeName
+                ' The new row stores the name trimmed, as lookups trim it.
+                r("PreferenceName") = AttributeName.Trim
                 r("PreferenceValue") = Value
                 ' Tables(0) and Tables(ConfigTableName) must be the same table for this row to
                 ' be found again.

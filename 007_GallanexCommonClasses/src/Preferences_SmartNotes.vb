@@ -293,7 +293,7 @@ Public Class Preferences_SmartNotes
             If results Is Nothing Then
                 Dim NewRow As DataRow
                 NewRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                NewRow("PreferenceName") = AttributeName
+                NewRow("PreferenceName") = AttributeName.Trim
                 NewRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(NewRow)
             Else

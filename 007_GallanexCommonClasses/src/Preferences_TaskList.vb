@@ -730,7 +730,7 @@ Public Class Preferences_TaskList
             ' preferences that an older file lacks.
             If dr Is Nothing Then
                 Dim ndr As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                ndr.Item("PreferenceName") = AttributeName
+                ndr.Item("PreferenceName") = AttributeName.Trim
                 ndr.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(ndr)
             Else
