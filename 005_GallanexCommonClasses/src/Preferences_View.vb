@@ -349,7 +349,7 @@ Public Class Preferences_View
             Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim())
             If oDataRow Is Nothing Then
                 Dim oDataRow2 As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                oDataRow2.Item("PreferenceName") = AttributeName
+                oDataRow2.Item("PreferenceName") = AttributeName.Trim()
                 oDataRow2.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oDataRow2)
                 SaveFile = True

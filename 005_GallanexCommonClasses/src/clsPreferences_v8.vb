@@ -335,7 +335,7 @@ Public Class Preferences_Timeline
 
 			If oRow Is Nothing Then 'Attribute doesn't exist...insert it.
 				Dim oNewRow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-				oNewRow.Item("PreferenceName") = AttributeName
+				oNewRow.Item("PreferenceName") = AttributeName.Trim
 				oNewRow.Item("PreferenceValue") = Value
 				oDataSetConfig.Tables(0).Rows.Add(oNewRow)
 				bAttributeHasChanged = True

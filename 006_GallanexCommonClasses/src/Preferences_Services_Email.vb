@@ -269,7 +269,7 @@ Public Class Preferences_Services_Email
             If dr Is Nothing Then
                 ' New names are added in memory and saved below. No default is created on read.
                 dr = oDataSetConfig.Tables(ConfigTableName).NewRow
-                dr("PreferenceName") = AttributeName
+                dr("PreferenceName") = AttributeName.Trim
                 dr("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(dr)
             Else

@@ -272,7 +272,7 @@ Public Class Preferences_SmartNotes
 
             If oRow Is Nothing Then
                 Dim oNewRow As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow
-                oNewRow.Item("PreferenceName") = AttributeName
+                oNewRow.Item("PreferenceName") = AttributeName.Trim()
                 oNewRow.Item("PreferenceValue") = Value
                 Me.oDataSetConfig.Tables(0).Rows.Add(oNewRow)
             Else

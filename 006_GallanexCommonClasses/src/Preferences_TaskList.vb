@@ -692,7 +692,7 @@ Public Class Preferences_TaskList
             If row Is Nothing Then
                 Dim newrow As DataRow
                 newrow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                newrow("PreferenceName") = AttributeName
+                newrow("PreferenceName") = AttributeName.Trim
                 newrow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(newrow)
                 bWrite = True

@@ -530,7 +530,7 @@ Public Class Preferences_GallanexSDK_Custom
             If dr Is Nothing Then
                 Dim drNew As DataRow
                 drNew = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                drNew.Item("PreferenceName") = AttributeName
+                drNew.Item("PreferenceName") = AttributeName.Trim
                 drNew.Item("PreferenceValue") = Value
                 ' Assumes the config table is the first table in the set.
                 oDataSetConfig.Tables(0).Rows.Add(drNew)

@@ -844,7 +844,7 @@ Public Class Preferences_Impact
             If tmpRow Is Nothing Then
                 Dim newRow As DataRow
                 newRow = oDataSetConfig.Tables(ConfigTableName).NewRow()
-                newRow("PreferenceName") = AttributeName
+                newRow("PreferenceName") = AttributeName.Trim
                 newRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(newRow)
             Else

@@ -341,9 +341,8 @@ Public Class Preferences_StandAlone
             If oDataRow Is Nothing Then
                 Dim myDataRow As DataRow
                 myDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                ' The lookup above trims the name, but a new row stores it as given, so
-                ' callers should pass names without surrounding spaces.
-                myDataRow("PreferenceName") = AttributeName
+                ' The lookup above trims the name, and so does a new row.
+                myDataRow("PreferenceName") = AttributeName.Trim
                 myDataRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(myDataRow)
             Else

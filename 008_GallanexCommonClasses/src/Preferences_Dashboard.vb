@@ -252,7 +252,7 @@ Public Class Preferences_Dashboard
             If oRowFind Is Nothing Then
                 Dim oRow As DataRow
                 oRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oRow("PreferenceName") = AttributeName
+                oRow("PreferenceName") = AttributeName.Trim
                 oRow("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(oRow)
                 bDirty = True

@@ -536,7 +536,7 @@ Public Class Preferences_GallanexSDK_Custom
             Dim oDataRow As DataRow = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If oDataRow Is Nothing Then
                 oDataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                oDataRow("PreferenceName") = AttributeName
+                oDataRow("PreferenceName") = AttributeName.Trim
                 oDataRow("PreferenceValue") = CType(Value, String)
                 oDataSetConfig.Tables(0).Rows.Add(oDataRow)
             Else

@@ -827,7 +827,7 @@ Public Class Preferences_Impact
             myRow = Me.oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If myRow Is Nothing Then
                 myRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow
-                myRow("PreferenceName") = AttributeName
+                myRow("PreferenceName") = AttributeName.Trim
                 myRow("PreferenceValue") = Value
                 Me.oDataSetConfig.Tables(0).Rows.Add(myRow)
                 bUpdate = True

@@ -226,7 +226,7 @@ Public Class Preferences_SmartNotes
             If dRow Is Nothing Then
                 'Create a new row
                 Dim drNew As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                drNew.Item("PreferenceName") = AttributeName
+                drNew.Item("PreferenceName") = AttributeName.Trim
                 drNew.Item("PreferenceValue") = Value
                 oDataSetConfig.Tables(0).Rows.Add(drNew)
             Else

@@ -327,7 +327,7 @@ Public Class Preferences_StandAlone
             Dim dr As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             If dr Is Nothing Then
                 Dim ndr As DataRow = Me.oDataSetConfig.Tables(ConfigTableName).NewRow
-                ndr("PreferenceName") = AttributeName
+                ndr("PreferenceName") = AttributeName.Trim
                 ndr("PreferenceValue") = Value
                 Me.oDataSetConfig.Tables(0).Rows.Add(ndr)
             Else

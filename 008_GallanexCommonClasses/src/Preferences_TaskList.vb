@@ -730,7 +730,7 @@ Public Class Preferences_TaskList
             If row Is Nothing Then
 
                 Dim newrow As DataRow = oDataSetConfig.Tables(ConfigTableName).NewRow
-                newrow("PreferenceName") = AttributeName
+                newrow("PreferenceName") = AttributeName.Trim
                 newrow("PreferenceValue") = Value
                 ' Tables(0) is the same table as ConfigTableName because the config file holds
                 ' only that one table.
