@@ -65,7 +65,7 @@ Public Class Preferences_Dashboard
 
     Public ReadOnly Property GridExConfigurationFilename() As String
         Get
-            Return PreferenceFolderSharedChartLayouts & "\" & Me.ComponentID & ".dtb"
+            Return PreferenceFolderSharedGridExayouts & "\" & Me.ComponentID & ".dtb"
         End Get
     End Property
 
@@ -325,6 +325,7 @@ Public Class Preferences_Dashboard
             Return Value
 
         Catch ex As Exception
+            LogError.Write(ex, "PreferencesDataSet:SetValue")
             Threading.Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(Me.ConfigFilenameCurrentDatabase)
