@@ -55,6 +55,7 @@ Public Class Preferences_Custom
                 ' A corrupt file is replaced by defaults, losing every stored value.
                 File.Delete(ConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
        {oDataSetConfig.Tables(0).Columns("PreferenceName")}

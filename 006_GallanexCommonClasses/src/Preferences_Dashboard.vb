@@ -160,6 +160,7 @@ Public Class Preferences_Dashboard
             Catch ex As Exception
                 IO.File.Delete(ConfigFilenameCurrentDatabase)
                 Me.CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

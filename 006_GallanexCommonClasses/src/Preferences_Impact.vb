@@ -479,6 +479,7 @@ Public Class Preferences_Impact
                 ' exception reaches the outer catch and the instance keeps an empty DataSet.
                 IO.File.Delete(ConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

@@ -101,6 +101,7 @@ Public Class Preferences_Memory
                 Catch ex As Exception
                     IO.File.Delete(AppConfigFilename)
                     CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 End Try

@@ -275,6 +275,7 @@ Public Class Preferences_StandAlone
                 ' logs, and returns Nothing.
                 IO.File.Delete(AppConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(AppConfigFilename)
                 Dim pk(0) As DataColumn
                 pk(0) = oDataSetConfig.Tables(0).Columns("PreferenceName")

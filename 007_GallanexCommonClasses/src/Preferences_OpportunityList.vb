@@ -706,6 +706,7 @@ Public Class Preferences_OpportunityList
                     ' SetValue fails.
                     File.Delete(AppConfigFilename)
                     Me.CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 End Try

@@ -164,6 +164,7 @@ Public Class Preferences_SmartNotes
                     ' also fails, the exception leaves the constructor.
                     File.Delete(AppConfigFilename)
                     CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(AppConfigFilename)
                     Dim PrimaryKey As DataColumn() = New DataColumn(0) {}
                     PrimaryKey(0) = .Tables(0).Columns("PreferenceName")
