@@ -113,6 +113,7 @@ Public Class Preferences_Timeline
         ' case.
         File.Delete(ConfigFilename)
         CreateConfigXMlFile()
+        oDataSetConfig.Reset()
         oDataSetConfig.ReadXml(ConfigFilename)
         ' this is really importanT, the primary key is required so that the find will work on the table rows
         oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}

@@ -209,6 +209,7 @@ Public Class Preferences_View
                 ' logs it and the instance has no loaded table.
                 File.Delete(ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

@@ -140,6 +140,7 @@ Public Class Preferences_SmartNotes
                     'if we have an error then we recreate the file in the theory that it is corrupt
                     System.IO.File.Delete(Me.AppConfigFilename)
                     Me.CreateConfigXMlFile()
+                    Me.oDataSetConfig.Reset()
                     Me.oDataSetConfig.ReadXml(Me.AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 End Try

@@ -89,6 +89,7 @@ Public Class Preferences_Custom
                 ' MasterSwitch. Every other stored setting is lost.
                 File.Delete(ConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

@@ -439,6 +439,7 @@ Public Class Preferences_Impact
                 ' second failure goes to the outer handler.
                 File.Delete(ConfigFilename)
                 Me.CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

@@ -66,6 +66,7 @@ Public Class Preferences_Memory
                     ' logs the error.
                     File.Delete(Me.AppConfigFilename)
                     CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(Me.AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns("PreferenceName")}
                 End Try

@@ -205,6 +205,7 @@ Public Class Preferences_StandAlone
                 ' An unreadable file is deleted and rebuilt. All stored preferences are
                 ' replaced by the two default rows.
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(AppConfigFilename)
                 'using presaved dataset
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}

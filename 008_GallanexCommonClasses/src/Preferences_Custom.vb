@@ -118,6 +118,7 @@ Public Class Preferences_Custom
                 ' A second failure is only logged, and the instance has no usable table.
                 IO.File.Delete(ConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

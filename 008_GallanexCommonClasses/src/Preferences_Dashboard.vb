@@ -127,6 +127,7 @@ Public Class Preferences_Dashboard
                 ' second failure is only logged, and the instance has no usable table.
                 IO.File.Delete(ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

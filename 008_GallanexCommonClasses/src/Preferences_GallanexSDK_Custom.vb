@@ -216,6 +216,7 @@ Public Class Preferences_GallanexSDK_Custom
             Catch ex As Exception
                 File.Delete(AppConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(AppConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

@@ -456,6 +456,7 @@ Public Class Preferences_Impact
                 'Delete this file and recreate.
                 File.Delete(Me.ConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(Me.ConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try

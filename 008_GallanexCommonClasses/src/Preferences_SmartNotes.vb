@@ -123,6 +123,7 @@ Public Class Preferences_SmartNotes
                 Catch ex As Exception
                     File.Delete(AppConfigFilename)
                     CreateConfigXMlFile()
+                    .Reset()
                     .ReadXml(AppConfigFilename)
                     .Tables(0).PrimaryKey = New DataColumn() {.Tables(0).Columns.Item("PreferenceName")}
                 End Try

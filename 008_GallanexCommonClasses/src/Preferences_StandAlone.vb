@@ -234,6 +234,7 @@ Public Class Preferences_StandAlone
                 ' defaults, so every stored preference is lost.
                 File.Delete(AppConfigFilename)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(AppConfigFilename)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
 

@@ -92,6 +92,7 @@ Public Class Preferences_View
                 ' just kill this file and re create it
                 File.Delete(Me.ConfigFilenameCurrentDatabase)
                 CreateConfigXMlFile()
+                oDataSetConfig.Reset()
                 oDataSetConfig.ReadXml(Me.ConfigFilenameCurrentDatabase)
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             End Try
