@@ -30,7 +30,7 @@ Public Class Preferences_Component
             ' The getter stores the trailing backslash back into the field so the file names
             ' below can be appended directly. For example, "C:\Share" becomes
             ' "C:\Share\Component.v5.Config.xml".
-            If Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared += "\"
+            If Not String.IsNullOrEmpty(_PreferenceFolderShared) AndAlso Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared += "\"
             Return _PreferenceFolderShared
         End Get
         Set(ByVal Value As String)
@@ -118,14 +118,27 @@ Public Class Preferences_Component
                 ' the key has to be set again after every load.
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             Catch ex As Exception
-                ' An unreadable file is deleted and rebuilt from the defaults, so every stored
-                ' setting is lost. If the rebuild or the second read also fails, the outer
-                ' handler only logs it, and the instance has no usable table.
-                IO.File.Delete(ConfigFilenameCurrentDatabase)
-                CreateConfigXMlFile()
-                oDataSetConfig.Reset()
-                oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
-                oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                ' A failed read is retried once after waiting for the file to be released. A
+                ' file that still cannot be read is deleted and rebuilt from the defaults, so
+                ' every stored setting is lost. If the rebuild or the last read also fails, the
+                ' outer handler only logs it, and the instance has no usable table.
+                Dim iCounter As Integer = 0
+                While Computer.FileInUse(ConfigFilenameCurrentDatabase)
+                    System.Threading.Thread.Sleep(100)
+                    iCounter = iCounter + 1
+                    If iCounter > 50 Then Exit While
+                End While
+                Try
+                    oDataSetConfig.Reset()
+                    oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
+                    oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                Catch ex2 As Exception
+                    IO.File.Delete(ConfigFilenameCurrentDatabase)
+                    CreateConfigXMlFile()
+                    oDataSetConfig.Reset()
+                    oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
+                    oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                End Try
             End Try
         Catch oErr As Exception
             ' Construction never throws; failures here are only logged.
@@ -240,9 +253,9 @@ Public Class Preferences_Component
     ''' </summary>
     ''' -------------------------------------------------------------------------
     Public Function SetValue(ByVal AttributeName As String, ByVal Value As String) As String
+        Dim bDirty As Boolean = False
         Try
             'Check if the value exists
-            Dim bDirty As Boolean = False
             Dim oRowFind As DataRow
             oRowFind = oDataSetConfig.Tables(ConfigTableName).Rows.Find(AttributeName.Trim)
             'Check if the value exists
@@ -276,16 +289,18 @@ Public Class Preferences_Component
             End If
             Return Value
         Catch oErr As Exception
-            ' After any failure this waits 5 s and retries the write once. The caller gets
-            ' Nothing whether or not the retry works.
             LogError.Write(oErr, "PreferencesDataSet:SetValue")
-            System.Threading.Thread.Sleep(5000)
-            Try
-                oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
-            Catch oErr2 As Exception
-                LogError.Write(oErr2, "PreferencesDataSet:SetValue")
-                Return Nothing
-            End Try
+            ' After a failure once a value has changed, this waits 5 s and retries the write
+            ' once. The caller gets Nothing whether or not the retry works.
+            If bDirty Then
+                System.Threading.Thread.Sleep(5000)
+                Try
+                    oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
+                Catch oErr2 As Exception
+                    LogError.Write(oErr2, "PreferencesDataSet:SetValue")
+                    Return Nothing
+                End Try
+            End If
             Return Nothing
         End Try
     End Function
