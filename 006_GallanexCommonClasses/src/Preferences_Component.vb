@@ -48,8 +48,7 @@ Public Class Preferences_Component
     End Property
 
     ''' <summary>
-    ''' The shared folder must be non-empty. Otherwise the path field stays Nothing, every
-    ''' filename property fails, and the error is only logged, leaving no table loaded.
+    ''' An empty shared folder leaves the file names without a folder.
     ''' </summary>
     Public Sub New(ByVal HostFramework As ActFramework, ByVal sPreferenceFolderShared As String, ByVal sDatabaseName As String, ByVal sTableName As String, ByVal sComponentID As String)
         Try
@@ -83,14 +82,28 @@ Public Class Preferences_Component
                 oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
        {oDataSetConfig.Tables(0).Columns("PreferenceName")}
             Catch ex As Exception
-                ' An unreadable file is deleted and rebuilt from defaults, losing every stored
-                ' value. If that also fails, the outer catch only logs.
-                File.Delete(ConfigFilenameCurrentDatabase)
-                CreateConfigXMlFile()
-                oDataSetConfig.Reset()
-                oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
-                oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
-       {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                ' A failed read is retried once after waiting for the file to be released. A file
+                ' that still cannot be read is deleted and rebuilt from defaults, losing every
+                ' stored value. If that also fails, the outer catch only logs.
+                Dim i As Integer = 0
+                While Computer.FileInUse(ConfigFilenameCurrentDatabase)
+                    Threading.Thread.Sleep(100)
+                    i += 1
+                    If i > 50 Then Exit While
+                End While
+                Try
+                    oDataSetConfig.Reset()
+                    oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
+                    oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
+           {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                Catch ex2 As Exception
+                    File.Delete(ConfigFilenameCurrentDatabase)
+                    CreateConfigXMlFile()
+                    oDataSetConfig.Reset()
+                    oDataSetConfig.ReadXml(ConfigFilenameCurrentDatabase)
+                    oDataSetConfig.Tables(0).PrimaryKey = New DataColumn() _
+           {oDataSetConfig.Tables(0).Columns("PreferenceName")}
+                End Try
             End Try
         Catch ex As Exception
             LogError.Write(ex, "PreferencesDataSet:New")
@@ -243,16 +256,19 @@ Public Class Preferences_Component
             End If
             Return Value
         Catch ex As Exception
-            ' After any failure, waits one second and retries the write once. Nothing is
-            ' returned whether or not the retry succeeds, and the in-memory change is kept.
+            ' After a failure once a value has changed, waits one second and retries the write
+            ' once. Nothing is returned whether or not the retry succeeds, and the in-memory
+            ' change is kept.
             LogError.Write(ex, "PreferencesDataSet:SetValue")
-            Threading.Thread.Sleep(1000)
-            Try
-                oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
-            Catch ex1 As Exception
-                LogError.Write(ex1, "PreferencesDataSet:SetValue")
-                Return Nothing
-            End Try
+            If NeedSave Then
+                Threading.Thread.Sleep(1000)
+                Try
+                    oDataSetConfig.WriteXml(ConfigFilenameCurrentDatabase)
+                Catch ex1 As Exception
+                    LogError.Write(ex1, "PreferencesDataSet:SetValue")
+                    Return Nothing
+                End Try
+            End If
             Return Nothing
         End Try
     End Function
@@ -262,7 +278,7 @@ Public Class Preferences_Component
         Get
             ' Appends a trailing backslash on read and stores it, e.g. "C:\Prefs" becomes
             ' "C:\Prefs\".
-            If Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared = _PreferenceFolderShared + "\"
+            If Not String.IsNullOrEmpty(_PreferenceFolderShared) AndAlso Not _PreferenceFolderShared.EndsWith("\") Then _PreferenceFolderShared = _PreferenceFolderShared + "\"
             Return _PreferenceFolderShared
         End Get
         Set(ByVal value As String)
