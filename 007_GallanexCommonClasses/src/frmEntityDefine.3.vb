@@ -483,7 +483,7 @@ Partial Public Class frmEntityDefine
                     Else
                         Dim cfd As CustomEntityFieldDescriptor = Nothing
 
-                        cfd = CType(GridEX1.GetRow.DataRow.Item("FieldDescriptor"), CustomEntityFieldDescriptor)
+                        If GridEX1.GetRow.DataRow.Item("FieldDescriptor") Is DBNull.Value = False Then cfd = CType(GridEX1.GetRow.DataRow.Item("FieldDescriptor"), CustomEntityFieldDescriptor)
 
                         If cfd Is Nothing Then
                             If Me.isNew Then
@@ -502,13 +502,17 @@ Partial Public Class frmEntityDefine
 
                         Call Act.Framework.Database.DescriptorBaseManager.SuspendNotification()
 
-                        If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, cfd) Then
-                            ' The schema is rebuilt and the screen refreshed only when the delete
-                            ' succeeds.
-                            dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
+                        Try
+                            If CustomSubEntity.SubEntityFieldDelete(HostFramework, EntityDescriptor, cfd) Then
+                                ' The schema is rebuilt and the screen refreshed only when the delete
+                                ' succeeds.
+                                dsStructure = DataSchema.PopulateSchemaFromCustomEntity(HostFramework, EntityManager, EntityDescriptor)
 
-                            RefreshGUI()
-                        End If
+                                RefreshGUI()
+                            End If
+                        Finally
+                            Call Act.Framework.Database.DescriptorBaseManager.ResumeNotification()
+                        End Try
 
                         Cursor.Current = curCur
                     End If
