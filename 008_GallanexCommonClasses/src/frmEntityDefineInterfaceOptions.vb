@@ -35,8 +35,10 @@ Public Class frmEntityDefineInterfaceOptions
         Try
             drEntity = cdrEntity
             EntityDescriptor = cEntityDescriptor
-            txtDisplayName.Text = EntityDescriptor.DisplayName
-            txtDescription.Text = EntityDescriptor.Description
+            If EntityDescriptor IsNot Nothing Then
+                txtDisplayName.Text = EntityDescriptor.DisplayName
+                txtDescription.Text = EntityDescriptor.Description
+            End If
             uichkTab.Checked = drEntity("Tab")
             uichkMenu.Checked = drEntity("Menu")
             uichkView.Checked = drEntity("View")
