@@ -68,8 +68,10 @@ Public Class frmEntityDefineInterfaceOptions
             End If
 
 
-            txtDisplayName.Text = EntityDescriptor.DisplayName
-            txtDescription.Text = EntityDescriptor.Description
+            If EntityDescriptor IsNot Nothing Then
+                txtDisplayName.Text = EntityDescriptor.DisplayName
+                txtDescription.Text = EntityDescriptor.Description
+            End If
             uichkTab.Checked = drEntity("Tab")
             uichkMenu.Checked = drEntity("Menu")
             uichkView.Checked = drEntity("View")
