@@ -56,8 +56,10 @@ Public Class frmEntityDefineInterfaceOptions : Inherits Gallanex.Common.Classes.
         Try
             drEntity = cdrEntity
             EntityDescriptor = cEntityDescriptor
-            txtDisplayName.Text = EntityDescriptor.DisplayName
-            txtDescription.Text = EntityDescriptor.Description
+            If EntityDescriptor IsNot Nothing Then
+                txtDisplayName.Text = EntityDescriptor.DisplayName
+                txtDescription.Text = EntityDescriptor.Description
+            End If
 
             uichkTab.Checked = CType(drEntity("Tab"), Boolean)
             uichkMenu.Checked = CType(drEntity("Menu"), Boolean)

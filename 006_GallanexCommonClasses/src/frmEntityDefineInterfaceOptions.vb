@@ -31,8 +31,10 @@ Public Class frmEntityDefineInterfaceOptions
         Try
             drEntity = cdrEntity
             EntityDescriptor = cEntityDescriptor
-            txtDisplayName.Text = EntityDescriptor.DisplayName
-            txtDescription.Text = EntityDescriptor.Description
+            If EntityDescriptor IsNot Nothing Then
+                txtDisplayName.Text = EntityDescriptor.DisplayName
+                txtDescription.Text = EntityDescriptor.Description
+            End If
 
             ' CBool on DBNull throws, so Tab, Menu and View must hold values. Otherwise the catch
             ' logs the error and the rest of the setup is skipped.
