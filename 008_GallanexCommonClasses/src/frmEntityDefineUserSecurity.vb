@@ -153,7 +153,9 @@ Public Class frmEntityDefineUserSecurity
             End If
 
             ' Index 0 is "Full Access", following the item order set in the designer; the combo
-            ' then shows the current row's access.
+            ' then shows the current row's access. The handler is detached first, so a reload
+            ' after Apply does not write into the current row.
+            RemoveHandler ComboBox1.SelectedValueChanged, AddressOf ComboBox1_SelectedValueChanged
             ComboBox1.SelectedIndex = 0
             If Me.GridEX1.GetRow IsNot Nothing Then
                 ComboBox1.SelectedItem = Me.GridEX1.GetRow().DataRow.item("Access")
@@ -215,6 +217,7 @@ Public Class frmEntityDefineUserSecurity
             ' list is passed back to SecuritySetUsers or SecuritySetTeams.
             Dim gAliUsers(gTabla.Rows.Count - 1) As FieldSecurityAccessListItem
             Dim gIntRowCount As Integer = 0
+            Dim blnEdited As Boolean = False
             Dim gDataRow As DataRow
 
 
@@ -236,7 +239,7 @@ Public Class frmEntityDefineUserSecurity
                     ' Only edited rows get Inclusive permission. Unedited rows keep the item
                     ' exactly as it was read.
                     DirectCast(gDataRow.Item("ALI"), FieldSecurityAccessListItem).Permission = FieldSecurityPermissionEnum.Inclusive
-                    gBlnChanged = True
+                    blnEdited = True
 
                 End If
 
@@ -250,6 +253,7 @@ Public Class frmEntityDefineUserSecurity
             Else
                 gHostFramework.Fields.SecuritySetTeams(gFieldDescriptor, gAliUsers)
             End If
+            If blnEdited Then gBlnChanged = True
 
             ' Apply stays off until the combo sets a row to a value that differs from its
             ' original.
