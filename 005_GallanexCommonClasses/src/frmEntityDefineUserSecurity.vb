@@ -17,7 +17,7 @@ Public Class frmEntityDefineUserSecurity
 #Region " Controls "
 
     ''' <summary>
-    ''' True once any applied row had a different access level.
+    ''' True once any row with a different access level was saved.
     ''' </summary>
     ReadOnly Property Changed()
         Get
@@ -228,6 +228,7 @@ Public Class frmEntityDefineUserSecurity
             Dim ALI(dt.Rows.Count - 1) As Act.Framework.Database.FieldSecurityAccessListItem
 
             Dim intIndex As Integer = 0
+            Dim bEdited As Boolean = False
             For Each row As DataRow In dt.Rows()
                 ' has the permission changed
                 If Not row.Item("Access") = row.Item("OrgAccess") Then
@@ -243,9 +244,7 @@ Public Class frmEntityDefineUserSecurity
                     ' Changed items are also given the Sys permission before saving.
                     DirectCast(row.Item("ALI"), Act.Framework.Database.FieldSecurityAccessListItem).Permission = Act.Framework.Database.FieldSecurityPermissionEnum.Sys
 
-                    ' Set before the save call and never reset, so Changed stays true once any row
-                    ' differed.
-                    gBlnChanged = True
+                    bEdited = True
                 End If
 
                 ALI(intIndex) = DirectCast(row.Item("ALI"), Act.Framework.Database.FieldSecurityAccessListItem)
@@ -257,6 +256,9 @@ Public Class frmEntityDefineUserSecurity
             Else
                 gHostFramework.Fields.SecuritySetTeams(gFieldDescriptor, ALI)
             End If
+            ' Set only after the save call, and never reset, so Changed stays true once any
+            ' differing row was saved.
+            If bEdited Then gBlnChanged = True
 
             ' Apply stays disabled until the next edit that differs from the loaded value.
             Me.btnApply.Enabled = False
