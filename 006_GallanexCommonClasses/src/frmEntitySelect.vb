@@ -97,8 +97,8 @@ Public Class frmEntitySelect
     End Sub
 
     ''' <summary>
-    ''' The designer gives this button a DialogResult of OK, so the dialog closes with OK once this
-    ''' handler returns, whatever path ran.
+    ''' The dialog stays open after this handler returns, so a table can then be picked from the
+    ''' reloaded list.
     ''' </summary>
     Private Sub uiBtnNewTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles uiBtnNewTable.Click
