@@ -66,7 +66,7 @@ Partial Class frmEntitySelect
         'uiBtnNewTable
         '
         Me.uiBtnNewTable.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.uiBtnNewTable.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnNewTable.DialogResult = System.Windows.Forms.DialogResult.None
         Me.uiBtnNewTable.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.uiBtnNewTable.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.uiBtnNewTable.Location = New System.Drawing.Point(12, 160)

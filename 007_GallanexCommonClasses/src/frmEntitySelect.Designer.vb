@@ -56,7 +56,7 @@ Partial Class frmEntitySelect
         'uiBtnNewTable
         '
         Me.uiBtnNewTable.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.uiBtnNewTable.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.uiBtnNewTable.DialogResult = System.Windows.Forms.DialogResult.None
         Me.uiBtnNewTable.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.uiBtnNewTable.Location = New System.Drawing.Point(11, 234)
         Me.uiBtnNewTable.Name = "uiBtnNewTable"

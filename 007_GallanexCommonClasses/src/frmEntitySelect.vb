@@ -108,8 +108,8 @@ Public Class frmEntitySelect
     End Sub
 
     ''' <summary>
-    ''' The designer gives this button DialogResult OK, so a modal dialog closes with OK once this
-    ''' handler returns.
+    ''' The dialog stays open after this handler returns, so a table can then be picked from the
+    ''' reloaded list.
     ''' </summary>
     Private Sub uiBtnNewTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnNewTable.Click
         Try
