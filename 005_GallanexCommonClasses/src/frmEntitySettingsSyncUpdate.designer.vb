@@ -178,6 +178,7 @@ Partial Class frmEntitySettingsSyncUpdate
         '
         'chkfileTypeDTB
         '
+        Me.chkfileTypeDTB.EditValue = True
         Me.chkfileTypeDTB.Enabled = False
         Me.chkfileTypeDTB.Location = New System.Drawing.Point(39, 26)
         Me.chkfileTypeDTB.Name = "chkfileTypeDTB"

@@ -170,7 +170,7 @@ Partial Class frmEntitySettingsSyncUpdate
         '
         Me.chkfileTypeDTB.AutoSize = True
         Me.chkfileTypeDTB.Checked = True
-        Me.chkfileTypeDTB.CheckState = System.Windows.Forms.CheckState.Indeterminate
+        Me.chkfileTypeDTB.CheckState = System.Windows.Forms.CheckState.Checked
         Me.chkfileTypeDTB.Enabled = False
         Me.chkfileTypeDTB.Location = New System.Drawing.Point(39, 26)
         Me.chkfileTypeDTB.Name = "chkfileTypeDTB"
