@@ -43,7 +43,7 @@ Public Class frmEntitySettingsSyncUpdate
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
                 Else
-                    ' At this point the previous sync archive has already been deleted.
+                    ' The previous sync archive is still in place.
                     MessageBox.Show("Error updating file: " & RemoteZipFileName, "Impact Suite", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             ElseIf HostFramework.ActDatabase.IsSubscriber Then
