@@ -288,8 +288,12 @@ Public Class Preferences_Services_Email
             oDataSetConfig.WriteXml(AppConfigFilename)
             Return Value
         Catch ex As Exception
-            ' Waits 1 s and retries the write once. Any first failure returns Nothing, even when
-            ' the retry succeeds; the change stays in memory either way.
+            If Not oDataSetConfig.Tables.Contains(ConfigTableName) Then
+                LogError.Write(ex, "PreferencesDataSet:SetValue")
+                Return Nothing
+            End If
+            ' When the table is loaded, waits 1 s and retries the write once. Any first failure
+            ' returns Nothing, even when the retry succeeds; the change stays in memory either way.
             Thread.Sleep(1000)
             Try
                 oDataSetConfig.WriteXml(AppConfigFilename)
