@@ -25,7 +25,9 @@ Partial Public Class CustomTableDesigner
 
         'Required for Windows.Forms Class Composition Designer support
         If (container IsNot Nothing) Then
-            container.Add(Me)
+            Dim holder As New Component
+            AddHandler holder.Disposed, Sub(sender As Object, e As EventArgs) Me.Dispose()
+            container.Add(holder)
         End If
     End Sub
 
@@ -76,6 +78,7 @@ Partial Public Class CustomTableDesigner
         pnl.BackColor = Color.Beige
         pnl.Dock = DockStyle.Top
         pnl.Visible = True
+        Me.DashboardControl.Controls.Add(pnl)
         pnl.BringToFront()
         ' Adding the panel to components ties its lifetime to this designer, so Dispose
         ' releases it.
