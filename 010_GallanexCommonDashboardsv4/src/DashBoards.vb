@@ -209,7 +209,7 @@ Public Class usrChartControl
     ''' </summary>
     Friend Function ShowDesigner() As Boolean
         Try
-            Dim frm As New Gallanex.Common.Dashboards.v4.frmDashboardDesignerChartControl(HostFramework, SQLSelectStatment, SQLSelectWhereClause, SQLSelectTableName)
+            Using frm As New Gallanex.Common.Dashboards.v4.frmDashboardDesignerChartControl(HostFramework, SQLSelectStatment, SQLSelectWhereClause, SQLSelectTableName)
             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Each assignment writes to this panel's preference keys. The values are only
                 ' written when the dialog returns OK.
@@ -217,6 +217,7 @@ Public Class usrChartControl
                 SQLSelectWhereClause = frm.SQLSelectWhereClause
                 SQLSelectTableName = frm.SQLSelectTableName
             End If
+            End Using
             Return True
         Catch ex As Exception
             LogError.Write(ex, "ShowDesigner")
