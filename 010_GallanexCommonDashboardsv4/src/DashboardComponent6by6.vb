@@ -520,7 +520,7 @@ Imports System.ComponentModel.Design
         Try
             ' Does nothing until InitializeDashboard has created the list control.
             If Not usrViewSubGenericDashBoard Is Nothing Then
-                usrViewSubGenericDashBoard.LoadPreferences()
+                usrViewSubGenericDashBoard.SavePreferences(False)
             End If
         Catch ex As Exception
             LogError.Write(ex, "DashboardComponent6by6:SavePreferences")
