@@ -240,6 +240,7 @@ Public Class DashboardComponentDIT
                 RemoveHandler oldFrameworkDashboardComponent.Display, AddressOf Me.OnDisplay
                 RemoveHandler MyBase.FilterClick, AddressOf Me.mybase_FilterClick
                 usrViewSubGenericDashBoard.Dispose()
+                usrViewSubGenericDashBoard = Nothing
             End If
 
         Catch ex As System.Exception
@@ -255,6 +256,8 @@ Public Class DashboardComponentDIT
             If Not frameworkDashboardComponent Is Nothing Then
                 AddHandler frameworkDashboardComponent.Connected, AddressOf Me.OnRefreshData
                 AddHandler frameworkDashboardComponent.Display, AddressOf Me.OnDisplay
+                RemoveHandler MyBase.FilterClick, AddressOf Me.mybase_FilterClick
+                AddHandler MyBase.FilterClick, AddressOf Me.mybase_FilterClick
 
                 InitializeDashboard()
 
@@ -266,8 +269,8 @@ Public Class DashboardComponentDIT
             End If
 
 
-        Catch
-            'Do nothing
+        Catch ex As System.Exception
+            LogError.Write(ex, "DashboardComponentDIT:OnFrameworkDashboardComponentChanged")
         End Try
 
 
@@ -351,14 +354,17 @@ Public Class DashboardComponentDIT
                 ' OnDisplay hides the filter button.
                 If CustomSubEntity.GetEntityManager(Me.HostFramework, Me.EntityName) Is Nothing Then
 
-                    Dim lbl As New Windows.Forms.Label
-                    lbl.Text = "usrViewGeneric:New: Custom table " & Me.EntityName & " was not found."
-                    lbl.Font = New Drawing.Font("Microsoft Sans Serif", 14)
-                    lbl.ForeColor = Drawing.Color.DarkRed
-                    lbl.BackColor = Drawing.Color.Transparent
-                    Me.Controls.Add(lbl)
+                    If Not Me.Controls.ContainsKey("lblEntityNotFound") Then
+                        Dim lbl As New Windows.Forms.Label
+                        lbl.Name = "lblEntityNotFound"
+                        lbl.Text = "usrViewGeneric:New: Custom table " & Me.EntityName & " was not found."
+                        lbl.Font = New Drawing.Font("Microsoft Sans Serif", 14)
+                        lbl.ForeColor = Drawing.Color.DarkRed
+                        lbl.BackColor = Drawing.Color.Transparent
+                        Me.Controls.Add(lbl)
 
-                    lbl.Dock = Windows.Forms.DockStyle.Top
+                        lbl.Dock = Windows.Forms.DockStyle.Top
+                    End If
 
                 Else
 
