@@ -257,6 +257,7 @@ Public Class DashboardComponentDITChart
                 RemoveHandler oldFrameworkDashboardComponent.Display, AddressOf OnDisplay
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
                 Me.usrViewSubGenericDashBoard.Dispose()
+                Me.usrViewSubGenericDashBoard = Nothing
             End If
         Catch ex As Exception
             LogError.Write(ex, "DashboardComponentDITChart:OnFrameworkDashboardComponentChanging")
@@ -273,6 +274,8 @@ Public Class DashboardComponentDITChart
             If frameworkDashboardComponent IsNot Nothing Then
                 AddHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
                 AddHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
+                RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
+                AddHandler Me.FilterClick, AddressOf mybase_FilterClick
                 InitializeDashboard()
 
             Else
@@ -281,7 +284,8 @@ Public Class DashboardComponentDITChart
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
                 Me.usrViewSubGenericDashBoard.Dispose()
             End If
-        Catch
+        Catch ex As Exception
+            LogError.Write(ex, "DashboardComponentDITChart:OnFrameworkDashboardComponentChanged")
         End Try
     End Sub
 
@@ -354,7 +358,11 @@ Public Class DashboardComponentDITChart
                     End If
 
                     If CustomSubEntity.GetEntityManager(Me.HostFramework, Me.EntityName) Is Nothing Then
+                        If Me.Controls.ContainsKey("lblCustomSubEntityNotAvailable") Then
+                            Exit Sub
+                        End If
                         Dim lblCustomSubEntityNotAvailable As New Label
+                        lblCustomSubEntityNotAvailable.Name = "lblCustomSubEntityNotAvailable"
                         lblCustomSubEntityNotAvailable.Text = "usrViewGeneric:New: Custom table " + Me.EntityName + " was not found."
                         lblCustomSubEntityNotAvailable.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!)
 
