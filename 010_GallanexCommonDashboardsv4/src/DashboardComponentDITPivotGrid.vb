@@ -255,6 +255,7 @@ Public Class DashboardComponentDITPivotGrid
                 RemoveHandler oldFrameworkDashboardComponent.Display, AddressOf OnDisplay
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
                 Me.usrViewSubGenericDashBoard.Dispose()
+                Me.usrViewSubGenericDashBoard = Nothing
             End If
         Catch ex As Exception
             LogError.Write(ex, "DashboardComponentDITPivotGrid:OnFrameworkDashboardComponentChanging")
@@ -271,13 +272,20 @@ Public Class DashboardComponentDITPivotGrid
             If frameworkDashboardComponent IsNot Nothing Then
                 AddHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
                 AddHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
+                RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
+                AddHandler Me.FilterClick, AddressOf mybase_FilterClick
                 InitializeDashboard()
 
             Else
-                RemoveHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
-                RemoveHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
+                If frameworkDashboardComponent IsNot Nothing Then
+                    RemoveHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
+                    RemoveHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
+                End If
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
-                Me.usrViewSubGenericDashBoard.Dispose()
+                If Me.usrViewSubGenericDashBoard IsNot Nothing Then
+                    Me.usrViewSubGenericDashBoard.Dispose()
+                    Me.usrViewSubGenericDashBoard = Nothing
+                End If
             End If
         Catch
         End Try
@@ -358,6 +366,10 @@ Public Class DashboardComponentDITPivotGrid
 
                         lblCustomSubEntityNotAvailable.ForeColor = Color.DarkRed
                         lblCustomSubEntityNotAvailable.BackColor = Color.Transparent
+                        lblCustomSubEntityNotAvailable.Name = "lblCustomSubEntityNotAvailable"
+                        If Me.Controls.ContainsKey(lblCustomSubEntityNotAvailable.Name) Then
+                            Me.Controls(lblCustomSubEntityNotAvailable.Name).Dispose()
+                        End If
                         Me.Controls.Add(lblCustomSubEntityNotAvailable)
                         lblCustomSubEntityNotAvailable.Dock = DockStyle.Top
 
