@@ -121,8 +121,8 @@ Public Class DashboardComponentOLP
     ''' Runs on every Display event and overwrites header and footer each time.
     ''' </summary>
     Protected Overridable Sub OnDisplay()
-        Me.Footer = "Test"
-        Me.Header = "Calendar: "
+        Me.Footer = String.Empty
+        Me.Header = LayoutToolboxFriendlyName
     End Sub
 
 
