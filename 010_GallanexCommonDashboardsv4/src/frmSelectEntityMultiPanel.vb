@@ -432,40 +432,45 @@ Public Class frmSelectEntityMultiPanel
                 Case "Panel2"
                     ' The panel's current values are passed in, so reopening the designer starts
                     ' from the last accepted query for that panel.
-                    Dim frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment2, Me.SQLSelectWhereClause2, Me.SQLSelectTableName2)
+                    Using frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment2, Me.SQLSelectWhereClause2, Me.SQLSelectTableName2)
                     If frmDesigner.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.SQLSelectStatment2 = frmDesigner.SQLSelectStatment
                         Me.SQLSelectWhereClause2 = frmDesigner.SQLSelectWhereClause
                         Me.SQLSelectTableName2 = frmDesigner.SQLSelectTableName
                     End If
+                    End Using
                 Case "Panel3"
-                    Dim frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment3, Me.SQLSelectWhereClause3, Me.SQLSelectTableName3)
+                    Using frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment3, Me.SQLSelectWhereClause3, Me.SQLSelectTableName3)
                     If frmDesigner.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.SQLSelectStatment3 = frmDesigner.SQLSelectStatment
                         Me.SQLSelectWhereClause3 = frmDesigner.SQLSelectWhereClause
                         Me.SQLSelectTableName3 = frmDesigner.SQLSelectTableName
                     End If
+                    End Using
                 Case "Panel4"
-                    Dim frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment4, Me.SQLSelectWhereClause4, Me.SQLSelectTableName4)
+                    Using frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment4, Me.SQLSelectWhereClause4, Me.SQLSelectTableName4)
                     If frmDesigner.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.SQLSelectStatment4 = frmDesigner.SQLSelectStatment
                         Me.SQLSelectWhereClause4 = frmDesigner.SQLSelectWhereClause
                         Me.SQLSelectTableName4 = frmDesigner.SQLSelectTableName
                     End If
+                    End Using
                 Case "Panel5"
-                    Dim frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment5, Me.SQLSelectWhereClause5, Me.SQLSelectTableName5)
+                    Using frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment5, Me.SQLSelectWhereClause5, Me.SQLSelectTableName5)
                     If frmDesigner.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.SQLSelectStatment5 = frmDesigner.SQLSelectStatment
                         Me.SQLSelectWhereClause5 = frmDesigner.SQLSelectWhereClause
                         Me.SQLSelectTableName5 = frmDesigner.SQLSelectTableName
                     End If
+                    End Using
                 Case "Panel6"
-                    Dim frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment6, Me.SQLSelectWhereClause6, Me.SQLSelectTableName6)
+                    Using frmDesigner As New frmDashboardDesignerChartControl(HostFramework, Me.SQLSelectStatment6, Me.SQLSelectWhereClause6, Me.SQLSelectTableName6)
                     If frmDesigner.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.SQLSelectStatment6 = frmDesigner.SQLSelectStatment
                         Me.SQLSelectWhereClause6 = frmDesigner.SQLSelectWhereClause
                         Me.SQLSelectTableName6 = frmDesigner.SQLSelectTableName
                     End If
+                    End Using
             End Select
 
         Catch ex As Exception
