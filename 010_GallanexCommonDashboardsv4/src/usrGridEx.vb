@@ -115,6 +115,7 @@ Public Class usrGridEx
             ' save writes a new one.
             Dim msg() As String = {"This layout file is damaged : ", GridexLayoutName.Substring(GridexLayoutName.LastIndexOf("\") + 1), vbCr, GridexLayoutName, vbCr & vbCr & "Click 'OK' to recreate this layout"}
             If MessageBox.Show(String.Concat(msg), "Grid Layout", MessageBoxButtons.OK, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.OK Then
+                fs.Close()
                 File.Delete(GridexLayoutName)
             End If
         Catch ex As UnauthorizedAccessException
@@ -137,8 +138,11 @@ Public Class usrGridEx
             Dim f As GridEXFilterCondition = mGridEx.RootTable.FilterCondition
             If File.Exists(LayoutName) Then File.Delete(LayoutName)
             Dim fs As FileStream = New FileStream(LayoutName, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
-            mGridEx.SaveLayoutFile(fs)
-            fs.Close()
+            Try
+                mGridEx.SaveLayoutFile(fs)
+            Finally
+                fs.Close()
+            End Try
             fs = Nothing
             mGridEx.RootTable.FilterCondition = f
         Catch ex As UnauthorizedAccessException
