@@ -73,9 +73,10 @@ Public Class usrPivotTable
             Next
 
 
-            Dim MyPivotDesigner As New PivotGridEditorForm()
-            MyPivotDesigner.InitEditingObject(PivotGridControl1)
-            MyPivotDesigner.ShowDialog()
+            Using MyPivotDesigner As New PivotGridEditorForm()
+                MyPivotDesigner.InitEditingObject(PivotGridControl1)
+                MyPivotDesigner.ShowDialog()
+            End Using
             ' The layout is saved whatever the dialog returns, so closing the designer always
             ' writes the file.
             PivotGridControl1.SaveLayoutToXml(LayoutFilename, OptionsLayoutBase.FullLayout)
