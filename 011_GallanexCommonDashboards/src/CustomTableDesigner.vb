@@ -98,7 +98,7 @@ Public Class CustomTableDesigner
             ' case-sensitive.
             If tableName = "ExternalSQL" Then tasks = Gallanex.Common.Utilities.GallanexEnumorators.DesignModeDashboard.CustomReports
 
-            Dim dashboardDesigner As New frmDashboardDesigner(pFramework, dashboardPreferences, tableName, ConnectionString, SQLString, sComponentID, Dashboard, Nothing, tasks, sComponentStyle)
+            Using dashboardDesigner As New frmDashboardDesigner(pFramework, dashboardPreferences, tableName, ConnectionString, SQLString, sComponentID, Dashboard, Nothing, tasks, sComponentStyle)
             If Dashboard Is Nothing Then
                 ' With no dashboard yet, the table name is read from the designer form before it
                 ' is shown. The dashboard is then built from that name.
@@ -119,11 +119,12 @@ Public Class CustomTableDesigner
                 Exit Sub
             Else
                 If sComponentStyle = Gallanex.Common.Utilities.GallanexEnumorators.ComponentStyle.Reporting Then
-                    Dim reportDesignerOptions As New frmDashboardLayoutOptions(pFramework, dashboardPreferences)
+                    Using reportDesignerOptions As New frmDashboardLayoutOptions(pFramework, dashboardPreferences)
                     reportDesignerOptions.Tablename = tableName
                     If reportDesignerOptions.ShowDialog = DialogResult.OK Then
 
                     End If
+                    End Using
                 Else
                     ' Only OK writes the SQL and connection string back, so Cancel leaves the
                     ' component unchanged.
@@ -133,6 +134,7 @@ Public Class CustomTableDesigner
                     End If
                 End If
             End If
+            End Using
         Catch ex As Exception
             ' Every failure becomes a warning box instead of propagating into the designer host.
             MessageBox.Show("Error in frmDashboardDesigner: " & vbCr & vbCr & ex.Message, "Dashboard Designer", MessageBoxButtons.OK, MessageBoxIcon.Warning)
