@@ -209,6 +209,7 @@ Partial Public Class frmDashboardDesigner
                             ' control. If cloning fails, an empty chart is used instead.
                             ChartControl1 = DirectCast(usrDashboardGeneric.ChartControl1.Clone, ChartControl)
                         Catch ex As Exception
+                            LogError.Write(ex, "InitializeUI:ChartClone")
                             ChartControl1 = New ChartControl
 
                         End Try
@@ -377,8 +378,8 @@ Partial Public Class frmDashboardDesigner
                     ' built.
                     If Me.GuageControl1.Gauges.Count = 0 Then
                         ' The wizard's file is chosen by whether PreferencesDashboard exists,
-                        ' while the restore above is chosen by the dashboard control. The two
-                        ' can therefore name different files.
+                        ' as OK's save and the wizard button choose it: the file the component
+                        ' reads back.
                         If PreferencesDashboard Is Nothing Then
                             OpenGuageWizard(GuageConfigurationFilename)
                         Else
