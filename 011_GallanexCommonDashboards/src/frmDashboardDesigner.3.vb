@@ -98,7 +98,7 @@ Partial Public Class frmDashboardDesigner
                         ' preferences before matching. For an unlisted table such as "Sales", the
                         ' default becomes "SALES CREATE_DATE".
                         If Me.PreferencesDashboard.GetValue("Filter.DateRangeFieldSelected") = String.Empty Then
-                            Select Case Me.TableName
+                            Select Case Me.TableName.ToUpper
                                 Case "ACTIVITY"
                                     Me.PreferencesDashboard.SetValue("Filter.DateRangeFieldSelected", "ACTIVITY START_DATE_TIME")
                                 Case "COMPANY"
