@@ -279,7 +279,7 @@ Partial Public Class frmDashboardDesigner
                     If SetHandlerOnStartUp Then
                         ' The saved preference holds a row Key, not the shown text.
                         Dim myDateRange As String = Me.PreferencesDashboard.GetValue("Filter.CurrentDateRange")
-                        If TableName.ToUpper = "HISTORY" Or TableName.ToUpper = "NOTE" Then myDateRange = "This Week"
+                        If TableName.ToUpper = "HISTORY" Or TableName.ToUpper = "NOTE" Then myDateRange = "Current Week"
 
                         ' With no saved range, row 0 is selected, which after sorting is "All
                         ' Dates" (SortID 1).
@@ -546,6 +546,7 @@ Partial Public Class frmDashboardDesigner
                     ' calls use.
                     Me.RefreshDashboard(True)
                 End If
+                myDateRangePopup.Dispose()
 
             End If
         Catch ex As Exception
