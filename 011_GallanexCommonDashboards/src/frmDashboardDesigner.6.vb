@@ -148,6 +148,7 @@ Partial Public Class frmDashboardDesigner
 
             BindAvailUsers(UserFileName, False)
 
+            RefreshDashboard(chkDeferUpdate.Checked)
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "BaseTeamsCommand_Click")
         End Try
