@@ -2,6 +2,7 @@
 
 Imports System
 Imports System.Data
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports System.Drawing.Drawing2D
 Imports System.ComponentModel.Design
@@ -72,12 +73,12 @@ Partial Public Class frmDashboardDesigner
                 ' The select list is everything before the first FROM in an uppercased copy. If
                 ' there is no FROM, Substring throws and the general handler logs it.
                 Dim Text As String = Me.QueryString.ToUpper.Replace("SELECT ", "")
-                Text = Text.Substring(0, Text.IndexOf("FROM"))
+                Text = Text.Substring(0, If(Regex.IsMatch(Text, "\bFROM\b"), Regex.Match(Text, "\bFROM\b").Index, -1))
                 Dim f As String() = Split(Text, ",")
                 For Each item As String In f
                     ' Bracketed and dotted forms are compared against the uppercased field name.
                     ' The loop does not stop, so the last matching item decides the query.
-                    If item.Trim.EndsWith(e.FilterCondition.Field.DataMember.Trim) Or item.Trim.EndsWith("[" + e.FilterCondition.Field.DataMember.ToUpper.Trim + "]") Or item.Trim.EndsWith("." + e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
+                    If item.Trim = e.FilterCondition.Field.DataMember.Trim Or item.Trim.EndsWith(" " + e.FilterCondition.Field.DataMember.Trim) Or item.Trim.EndsWith("[" + e.FilterCondition.Field.DataMember.ToUpper.Trim + "]") Or item.Trim.EndsWith("." + e.FilterCondition.Field.DataMember.ToUpper.Trim) Then
                         If item.Contains("[GROUP]") Then item = item.Replace("[GROUP]", "GROUP")
                         If item.IndexOf(".") = -1 Then
                             ' A match without a table prefix clears the query, although a later
