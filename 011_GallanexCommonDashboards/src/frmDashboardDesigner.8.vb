@@ -294,6 +294,8 @@ Partial Public Class frmDashboardDesigner
                 ' not apply a skin. It is reattached after the selection below.
                 Dim skins As DevExpress.Skins.SkinContainerCollection = DevExpress.Skins.SkinManager.Default.Skins
 
+                Me.cboPivotSkin.Items.Clear()
+
                 For i As Integer = 0 To skins.Count - 1
                     Dim skinUnit As String = String.Empty
 
