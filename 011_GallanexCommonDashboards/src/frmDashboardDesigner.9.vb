@@ -156,6 +156,8 @@ Partial Public Class frmDashboardDesigner
 
         End Try
 
+        If System.IO.File.Exists(ChartTempFile) Then System.IO.File.Delete(ChartTempFile)
+
         ' This runs after both success and failure.
         RefresUI()
 
@@ -186,9 +188,9 @@ Partial Public Class frmDashboardDesigner
     Private Sub btnProperty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProperty.Click
 
         Try
-            Dim _Fields As New frmPropertiesPivotField(Me.PivotGridControl1.Fields)
-            _Fields.ShowDialog()
-            MessageBox.Show("")
+            Using _Fields As New frmPropertiesPivotField(Me.PivotGridControl1.Fields)
+                _Fields.ShowDialog()
+            End Using
 
         Catch ex As Exception
 
@@ -222,7 +224,7 @@ Partial Public Class frmDashboardDesigner
 
                 Dim _SeriesList As New Gallanex.Common.GridEx.Rules
                 Dim _TableSelected As String = String.Empty
-                Dim f As New frmSeriesBuilder(HostFramework, oDSUsers, TableName, GridEX)
+                Using f As New frmSeriesBuilder(HostFramework, oDSUsers, TableName, GridEX)
 
                 If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
@@ -235,6 +237,7 @@ Partial Public Class frmDashboardDesigner
                     Exit Sub 'end - nothing more to do here
 
                 End If
+                End Using
 
                 'remove the default series
                 ChartControl1.Series.Clear()
@@ -247,9 +250,9 @@ Partial Public Class frmDashboardDesigner
                     ' keeps whatever series were built up to that point.
                     If DirectCast(row1("isEnabled"), Boolean) = True Then
 
-                        ' Single quotes are doubled, and that doubled name is used for the series
-                        ' name, the legend text and the filter value alike.
-                        Dim EmployeeName As String = row1("Column2").ToString.Replace("'", "''")
+                        ' The name is used for the series name, the legend text and the filter
+                        ' value alike.
+                        Dim EmployeeName As String = row1("Column2").ToString
                         Dim series As New DevExpress.XtraCharts.Series(EmployeeName, DevExpress.XtraCharts.ViewType.Bar)
                         series.LegendText = EmployeeName
 
