@@ -35,7 +35,6 @@ Partial Public Class frmDashboardDesigner
             If FilterCondition Is Nothing Then
                 Return String.Empty
             End If
-            GridEX.RootTable.FilterCondition = FilterCondition
             Dim FILTERCODE As String = ""
             Dim res As String = ""
             If Not FilterCondition Is Nothing Then
@@ -45,11 +44,9 @@ Partial Public Class frmDashboardDesigner
                     Dim v2 As String = ""
                     If Not FilterCondition.Value1 Is Nothing Then
                         v1 = FilterCondition.Value1.ToString
-                        v1 = v1.Replace("'", "''")
                     End If
                     If Not FilterCondition.Value2 Is Nothing Then
                         v2 = FilterCondition.Value2.ToString
-                        v2 = v2.Replace("'", "''")
                     End If
 
                     Dim dataMember As String = Data.SQL.ConvertDataMemberForOLEDB2(10, TableName, FilterCondition.Field.DataMember, Nothing, False, Nothing)
@@ -85,13 +82,13 @@ Partial Public Class frmDashboardDesigner
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.Between Then
                             If Not FilterCondition.Value1 Is Nothing Then
                                 If Not FilterCondition.Value2 Is Nothing Then
-                                    FILTERCODE &= " (" + dataMember + " BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyy/MM/dd") & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyy/MM/dd") & "' ) "
+                                    FILTERCODE &= "(CONVERT(""varchar""(8)," + dataMember + ", 112) BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "')"
                                 End If
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotBetween Then
                             If Not FilterCondition.Value1 Is Nothing Then
                                 If Not FilterCondition.Value2 Is Nothing Then
-                                    FILTERCODE &= " (" + dataMember + " NOT BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyy/MM/dd") & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyy/MM/dd") & "' ) "
+                                    FILTERCODE &= "(CONVERT(""varchar""(8)," + dataMember + ", 112) NOT BETWEEN '" & DirectCast(FilterCondition.Value1, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "' AND '" & DirectCast(FilterCondition.Value2, Date).ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "')"
                                 End If
                             End If
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsNull Or FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.IsEmpty Then
@@ -121,7 +118,7 @@ Partial Public Class frmDashboardDesigner
                                 Case TypeCode.Boolean
                                     FILTERCODE &= " = '" & v1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') = '%" & v1.Replace("'", "''") & "'"
+                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') like '%" & v1.Replace("'", "''") & "'"
 
                                 Case Else
                                     FILTERCODE &= " like '%" & v1.Replace("'", "''") & "'"
@@ -134,7 +131,7 @@ Partial Public Class frmDashboardDesigner
                                 Case TypeCode.Boolean
                                     FILTERCODE &= " = '" & v1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') = '%" & v1.Replace("'", "''") & "%'"
+                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') like '%" & v1.Replace("'", "''") & "%'"
                                 Case Else
                                     FILTERCODE &= " like '%" & v1.Replace("'", "''") & "%'"
                             End Select
@@ -145,14 +142,14 @@ Partial Public Class frmDashboardDesigner
                                 Case TypeCode.Boolean
                                     FILTERCODE &= " <> '" & v1.Replace("'", "''") & "'"
                                 Case TypeCode.Decimal
-                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') <> '%" & v1.Replace("'", "''") & "%'"
+                                    FILTERCODE = " convert( " & dataMember & " , 'System.String') not like '%" & v1.Replace("'", "''") & "%'"
                                 Case Else
                                     FILTERCODE &= " not like '%" & v1.Replace("'", "''") & "%'"
                             End Select
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.EqualTo Then
 
-                            FILTERCODE &= "='" & v1 & "'"
+                            FILTERCODE &= "='" & v1.Replace("'", "''") & "'"
 
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.NotEqualTo Then
 
@@ -215,7 +212,7 @@ Partial Public Class frmDashboardDesigner
                                 Case TypeCode.Boolean
                                     FILTERCODE &= " = '" & v1.Replace("'", "''") & "'"
                                 Case Else
-                                    FILTERCODE &= " <= '" & v1.Replace("'", "''") & "' OR " + dataMember + "  >= '" & v2.Replace("'", "''") & "'"
+                                    FILTERCODE = " (" & dataMember & " < '" & v1.Replace("'", "''") & "' OR " + dataMember + "  > '" & v2.Replace("'", "''") & "') "
                             End Select
                         ElseIf FilterCondition.ConditionOperator = Janus.Data.ConditionOperator.In Then
 
@@ -273,12 +270,13 @@ Partial Public Class frmDashboardDesigner
                             subFilter &= ")"
                         End If
                         If subFilter <> "" Then
-                            FILTERCODE += " " + c.LogicalOperator.ToString.ToUpper() + " "
+                            FILTERCODE += If(FILTERCODE = "", "", " " + c.LogicalOperator.ToString.ToUpper() + " ")
                             FILTERCODE += subFilter
                         End If
                     Next
                 End If
             End If
+            GridEX.RootTable.FilterCondition = FilterCondition
             Return FILTERCODE
         Catch ex As Exception
             LogError.Write(ex, "GetFilterCondition")
@@ -353,19 +351,23 @@ Partial Public Class frmDashboardDesigner
 
         Try
 
-            Dim form As PresetManager.PresetManagerForm = New PresetManager.PresetManagerForm(GuageControl1)
-            If (form.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            Using form As PresetManager.PresetManagerForm = New PresetManager.PresetManagerForm(GuageControl1)
+                Dim result As DialogResult = form.ShowDialog()
+                If (result = Windows.Forms.DialogResult.OK) Then
 
-                Using reader As System.IO.MemoryStream = New System.IO.MemoryStream(form.TargetPreset.LayoutInfo.Data)
-                    GuageControl1.RestoreLayoutFromStream(reader)
-                End Using
-            Else
-                If System.IO.File.Exists(filename) Then
+                    Using reader As System.IO.MemoryStream = New System.IO.MemoryStream(form.TargetPreset.LayoutInfo.Data)
+                        GuageControl1.RestoreLayoutFromStream(reader)
+                    End Using
+                    GuageControl1.SaveLayoutToXml(filename)
+                Else
+                    If System.IO.File.Exists(filename) Then
 
-                    GuageControl1.RestoreLayoutFromXml(filename)
+                        GuageControl1.RestoreLayoutFromXml(filename)
 
+                    End If
                 End If
-            End If
+                Return result
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "OpenGuageDesigner")
         End Try
