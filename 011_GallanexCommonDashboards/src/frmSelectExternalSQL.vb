@@ -131,6 +131,8 @@ Public Class frmSelectExternalSQL
                 MessageBox.Show("Test failed.", "Impact", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             Else
+                cboArgumentX.Items.Clear()
+                cboArgumentY.Items.Clear()
                 For Each col As DataColumn In dtTest.Columns
                     cboArgumentX.Items.Add(col.ColumnName)
                     cboArgumentY.Items.Add(col.ColumnName)
