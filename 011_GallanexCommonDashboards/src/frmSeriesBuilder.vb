@@ -194,13 +194,16 @@ Public Class frmSeriesBuilder
 
         'get the menu execution selections
         Try
-            ' On the desktop tier this skips straight to the rebind.
+            ' On the desktop tier this skips straight to the grid reload.
             If HostFramework.LicenseManager.ProductTier <> ProductTier.ActV8Desktop Then
 
                 'reset all rules to false; they are turned back on
                 'based on the team roster
                 For Each oDRuleRw As DataRow In oDSUsers.Tables("Rules").Rows
                     oDRuleRw("isEnabled") = "FALSE"
+                Next
+                For Each oColumn0 As Object In Me.AryUsers
+                    CType(oColumn0, GridExFunctions.myGridEXFormatCondition).Enabled = False
                 Next
                 Dim Users = HostFramework.Teams.GetTeam(sender.tag).Roster
                 For Each User As Act.Framework.Users.User In Users
@@ -215,7 +218,8 @@ Public Class frmSeriesBuilder
                     Next
                 Next
             End If
-            BindAvailUsers()
+            GridEX_AvailUsers.Refetch()
+            GridEX_AvailUsers.Refresh()
         Catch ex As Exception
             LogError.Write(ex, "BaseTeamsCommand_Click")
         End Try
@@ -294,7 +298,8 @@ Public Class frmSeriesBuilder
                     ' Key must parse as a Guid. Any failure here ends the loop through the outer
                     ' Catch, so the grid keeps its previous binding and AryUsers holds only the
                     ' rows added so far.
-                    If Me.HostFramework.Users.GetUser(New Guid(row("Key").ToString)).Status = Act.Framework.Users.Status.Active Then
+                    Dim oUser As Act.Framework.Users.User = Me.HostFramework.Users.GetUser(New Guid(row("Key").ToString))
+                    If oUser IsNot Nothing AndAlso oUser.Status = Act.Framework.Users.Status.Active Then
                         AryUsers.Add(GridExFunctions.GridExBase(GridEX_AvailUsers, row, 0, "Column2", New Guid))
                     End If
 
@@ -377,6 +382,9 @@ Public Class frmSeriesBuilder
                 If Not Found Then
                     aryToDelete.Add(ds.Tables(0).Rows(intIndex))
                 End If
+            Next
+            For Each oDelRow As DataRow In aryToDelete
+                ds.Tables(0).Rows.Remove(oDelRow)
             Next
         Catch ex As Exception
             LogError.Write(ex, "LoadXMLFile_Users")
