@@ -34,8 +34,11 @@ Partial Friend Class DocEngine
         Dim processen() As Process
         processen = Process.GetProcessesByName("winword")
         For Each p As Process In processen
+            p.Kill()
+            p.WaitForExit()
             p.Close()
         Next
+        Return True
     End Function
 
 End Class
