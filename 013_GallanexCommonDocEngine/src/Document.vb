@@ -251,7 +251,7 @@ Public Class Document
                 Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentType.PDF
                     sExt = ".RTF"
                 Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentType.HTML
-                    sExt = ".DOC"
+                    sExt = ".HTM"
                 Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentType.Email
                     sExt = ".RTF"
                 Case Gallanex.Common.Utilities.GallanexEnumorators.DocumentType.Fax
@@ -279,6 +279,8 @@ Public Class Document
                     ' ConvertToPDF returns Nothing on every failure path, so this check is what
                     ' stops the attach step from working on a missing file.
                     If sFileName Is Nothing Then
+                        myMergeDocuments.ProgressBarClose()
+                        myMergeDocuments.Dispose(True)
                         Exit Sub
                     End If
                 End If
@@ -627,9 +629,10 @@ Public Class Document
                                                ByVal currentRecordOnly As Boolean)
 
 
+        Dim myMergeDocuments As MergeDocuments = Nothing
         Try
 
-            Dim myMergeDocuments As New MergeDocuments(HostApplication,
+            myMergeDocuments = New MergeDocuments(HostApplication,
                                                        HostFramework,
                                                        HostTableName,
                                                        EntityDataRow,
@@ -1090,6 +1093,14 @@ Public Class Document
             myMergeDocuments.Dispose(True)
 
         Catch ex As Exception
+            If myMergeDocuments IsNot Nothing Then
+                Try
+                    myMergeDocuments.ProgressBarClose()
+                    myMergeDocuments.Dispose(True)
+                Catch exCleanup As Exception
+                    LogError.Write(exCleanup, "Document: MergeDocuments cleanup")
+                End Try
+            End If
             ' The length guard keeps Substring(0, 30) from throwing on short messages.
             If ex.Message.Length > 29 Then
                 If ex.Message.Substring(0, 30) = "The RPC server is unavailable." Then
@@ -1179,7 +1190,7 @@ Public Class Document
                             myRunMode,
                             Template,
                             IO.Path.GetTempPath,
-                            IO.Path.GetFileNameWithoutExtension(IO.Path.GetTempFileName()),
+                            IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName()),
                             1,
                             prvCurrentTargetTableName,
                             CurrentContact,
@@ -1214,7 +1225,7 @@ Public Class Document
                 sFileName = myMergeDocuments.MergeTemplate(oWord,
                                                            Template,
                                                            IO.Path.GetTempPath,
-                                                           IO.Path.GetFileNameWithoutExtension(IO.Path.GetTempFileName()),
+                                                           IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName()),
                                                            ".PDF",
                                                            True,
                                                            PreferencesPrint,
@@ -1315,12 +1326,11 @@ Public Class Document
             ' picked up.
             Dim sExt As String = sDisplayName.Substring((sDisplayName.LastIndexOf("."))).ToUpper
 
-            myMergeDocuments.MergeTemplate(Nothing, sTemplate, IO.Path.GetTempPath(), sDisplayName, sExt, AutoExpandWordTable, PreferencesPrint, lMergeFields)
+            Dim sMergedFile As String = myMergeDocuments.MergeTemplate(Nothing, sTemplate, IO.Path.GetTempPath(), sDisplayName, sExt, AutoExpandWordTable, PreferencesPrint, lMergeFields)
 
-            ' The body is read back from the temp folder plus the template's own file name. For
-            ' example, Reminder.htm is read from %TEMP%\Reminder.htm, so the template is expected
-            ' to produce HTML.
-            Dim sMessageBody As String = myMergeDocuments.GetMessageBodyFromHTML(IO.Path.GetTempPath() & sDisplayName, PreferencesPrint)
+            ' The body is read back from the file the merge wrote in the temp folder, so the
+            ' template is expected to produce HTML.
+            Dim sMessageBody As String = myMergeDocuments.GetMessageBodyFromHTML(sMergedFile, PreferencesPrint)
             ' The return receipt is requested only when the value is exactly "TRUE".
             Dim lReturnReceipt As Boolean = IIf(PreferencesPrint.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
             ' The preference must hold a number. An empty or non-numeric value makes CInt throw,
@@ -1384,9 +1394,9 @@ Public Class Document
             Dim sDisplayName As String = sTemplate.Substring((sTemplate.LastIndexOf("\") + 1))
             Dim sExt As String = sDisplayName.Substring((sDisplayName.LastIndexOf("."))).ToUpper
 
-            myMergeDocuments.MergeTemplate(Nothing, sTemplate, IO.Path.GetTempPath(), sDisplayName, sExt, AutoExpandWordTable, PreferencesPrint, lMergeFields)
+            Dim sMergedFile As String = myMergeDocuments.MergeTemplate(Nothing, sTemplate, IO.Path.GetTempPath(), sDisplayName, sExt, AutoExpandWordTable, PreferencesPrint, lMergeFields)
 
-            Dim sMessageBody As String = myMergeDocuments.GetMessageBodyFromHTML(IO.Path.GetTempPath() & sDisplayName, PreferencesPrint)
+            Dim sMessageBody As String = myMergeDocuments.GetMessageBodyFromHTML(sMergedFile, PreferencesPrint)
             Dim lReturnReceipt As Boolean = IIf(PreferencesPrint.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
             Dim iHistoryType As Short = CShort(CInt(PreferencesPrint.GetValue("CreateHistory.Activity")))
 
