@@ -16,6 +16,8 @@ Public Class Email
     ''' exception. Every parameter except the password is logged first.
     ''' </summary>
     Public Shared Function SendEmailviaSMTP(ByVal Logger As EmailLogFile, ReportFileName As String, Emailto As String, Emailcc As String, Emailbcc As String, EmailSubject As String, BodyHTML As String, BodyText As String, EMAILAsPlaintext As Boolean, EmailFrom As String, EMAILAttachment As String, SMTPClient As String, SMTPPort As String, SMTPUserName As String, SMTPPassword As String, TestMode As Boolean, TestModeEmailTo As String, EnableSSL As Boolean) As Boolean
+        Dim mail As Net.Mail.MailMessage = Nothing
+        Dim smtp As SmtpClient = Nothing
         Try
             Logger.Write(" AutoRun : SendSMTP  " & vbCr)
             Logger.Write(" SendSMTP : ReportFileName  = " & ReportFileName & vbCr)
@@ -35,7 +37,7 @@ Public Class Email
             Logger.Write(" SendSMTP : TestModeEmailTo  = " & TestModeEmailTo & vbCr)
             Logger.Write(" SendSMTP : EnableSSL  = " & EnableSSL.ToString & vbCr)
 
-            Dim mail As New Net.Mail.MailMessage
+            mail = New Net.Mail.MailMessage
             Logger.Write(" SendSMTP : mail = New Net.Mail.MailMessage" & vbCr)
 
             ' Only Nothing stops here. This runs before the test-mode branch, so a Nothing
@@ -110,7 +112,7 @@ Public Class Email
             End If
 
 
-            Dim smtp As New SmtpClient(SMTPClient)
+            smtp = New SmtpClient(SMTPClient)
             Logger.Write(" SendSMTP : SendSMTP New Net.Mail.SmtpClient " & vbCr)
             smtp.Credentials = New System.Net.NetworkCredential(SMTPUserName, SMTPPassword)
             Logger.Write(" SendSMTP : SendSMTP New Net.NetworkCredential" & vbCr)
@@ -149,6 +151,9 @@ Public Class Email
             End If
             Logger.Write(" AutoRun : SendSMTP ERROR =" & ex.Message & vbCr)
             LogError.Write(ex, "SendSMTP")
+        Finally
+            If mail IsNot Nothing Then mail.Dispose()
+            If smtp IsNot Nothing Then smtp.Dispose()
         End Try
 
         Return False
@@ -603,8 +608,7 @@ Public Class Email
 
     Public Shared Function SendEmailviaOutLook(ByVal sEmailAddress As String, ByVal ccList As String, ByVal sEmailBody As String, ByVal sEmailSubject As String, ByVal lCreateHistory As Boolean, ByVal lReturnReceipt As Boolean, ByVal lIsPrivate As Boolean, ByVal sAttachments As String, ByVal lPreview As Boolean, ByVal HTMLFormat As Boolean) As Boolean
         Try
-            SendEmailviaOutLook(sEmailAddress, ccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Nothing)
-            Return True
+            Return SendEmailviaOutLook(sEmailAddress, ccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Nothing)
         Catch ex As Exception
             LogError.Write(ex, "SendEmailviaOutLook: sEmailAddress")
         End Try
@@ -631,9 +635,11 @@ Public Class Email
             End If
 
             If SeperateEmails Then
+                Dim allSent As Boolean = True
                 For Each emailAddress As String In toList
-                    Return SendEmailviaOutLook(emailAddress.ToString, sccList, sbccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
+                    If Not SendEmailviaOutLook(emailAddress.ToString, sccList, sbccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images) Then allSent = False
                 Next
+                Return allSent
             Else
                 Dim stoList = String.Empty
                 Dim stoList2 As String
@@ -652,8 +658,7 @@ Public Class Email
 
     Public Shared Function SendEmailviaOutLook(ByVal sEmailAddress As String, ByVal ccList As String, ByVal sEmailBody As String, ByVal sEmailSubject As String, ByVal lCreateHistory As Boolean, ByVal lReturnReceipt As Boolean, ByVal lIsPrivate As Boolean, ByVal sAttachments As String, ByVal lPreview As Boolean, ByVal HTMLFormat As Boolean, ByVal Images As String()) As Boolean
         Try
-            SendEmailviaOutLook(sEmailAddress, ccList, Nothing, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
-            Return True
+            Return SendEmailviaOutLook(sEmailAddress, ccList, Nothing, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
         Catch ex As Exception
             LogError.Write(ex, "SendEmailviaOutLook: BccNothng")
         End Try
@@ -688,6 +693,7 @@ Public Class Email
             ' blocks until it closes.
             Dim fSendEmail As New frmSendEmail(HostApplication, HostFramework, cContactsTO, cContactsCCd)
             fSendEmail.ShowDialog(HostApplication)
+            Return True
 
         Catch ex As Exception
             LogError.Write(ex, "CreateEmailviaOutLook")
@@ -777,7 +783,7 @@ Public Class Email
                             Catch
                             End Try
 
-                            sEmailBody = sEmailBody.Replace(srcPattern, "src=""cid:" & contentId & """")
+                            sEmailBody = Replace(sEmailBody, srcPattern, "src=""cid:" & contentId & """", 1, -1, CompareMethod.Text)
                         End If
 
                     Next
