@@ -238,6 +238,7 @@ Partial Public Class MergeDocuments
             ' document into the data otherwise create the row.
 
             Dim FieldColNumber As Integer = oWord.Selection.Information(16) ' Note that "16" needs to be converted to a value
+            Dim FieldRowNumber As Integer = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdEndOfRangeRowNumber)
             ' ListItem is the zero-based position in OppList; position 0 is the row that already
             ' holds the field.
             Dim ListItem As Integer = 0
@@ -390,12 +391,12 @@ Partial Public Class MergeDocuments
                   MergeText = ex.Message
                End Try
 
-                 ' Row ListItem + 2 of the first table in the selection is written. ListItem 1
-                 ' goes to row 3 and ListItem 2 to row 4, so the field is expected in row 2 under
-                 ' one heading row. The column is the one read from the selection, and it is the
+                 ' Row ListItem below the field's own row of the first table in the selection is
+                 ' written. ListItem 1 goes to the row just under the field and ListItem 2 to the
+                 ' next. The column is the one read from the selection, and it is the
                  ' same for every row.
                  If ListItem <> 0 Then
-                     oWord.Selection.Tables(1).Cell(ListItem + 2, FieldColNumber).Range.Text = MergeText
+                     oWord.Selection.Tables(1).Cell(FieldRowNumber + ListItem, FieldColNumber).Range.Text = MergeText
                  End If
                  ListItem += 1
 
