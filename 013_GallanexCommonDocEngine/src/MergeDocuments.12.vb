@@ -242,9 +242,13 @@ Partial Public Class MergeDocuments
                                 Case Act.Framework.Database.FieldDataType.HTMLText, Act.Framework.Database.FieldDataType.RICHTEXT
                                     Try
                                         RowText = CStr(child_nfd.GetValue(NotesDataRow))
-                                        RowText = Classes.RTF.ConvertRTFtoTXT(RowText, New RichTextBox)
+                                        Using RowRtb As New RichTextBox
+                                            RowText = Classes.RTF.ConvertRTFtoTXT(RowText, RowRtb)
+                                        End Using
                                         If RowText.ToUpper.StartsWith("{\RTF1") Then
-                                            RowText = Classes.RTF.ConvertRTFtoTXT(RowText, New RichTextBox)
+                                            Using RowRtb As New RichTextBox
+                                                RowText = Classes.RTF.ConvertRTFtoTXT(RowText, RowRtb)
+                                            End Using
                                         ElseIf RowText.ToUpper.StartsWith("<SPAN ") Then
                                             RowText = Classes.RTF.ConvertHtmlToPlainText(RowText)
                                         ElseIf RowText.ToUpper.StartsWith("<!DOCTYPE ") Then
