@@ -70,7 +70,7 @@ End Enum
     ''' <summary>
     ''' Formats the first activity's value for FieldName and returns it. If a matching field is
     ''' found in the document, it instead walks every activity and writes values into table
-    ''' cells, and the return value becomes EmptyReturnString. A Nothing or empty list returns
+    ''' cells, and the return value is the first activity's value. A Nothing or empty list returns
     ''' String.Empty and leaves the document untouched.
     ''' </summary>
     Private Function MergeWordVariableChildActivityList(oWord As Object, FieldName As String, ActivityList As Act.Framework.Activities.ActivityList, AutoExpandWordTable As Boolean, CurrentFieldValue As String, Preferences As PreferencesDataSet) As String
@@ -317,9 +317,8 @@ End Enum
             '
             If bFoundCHILD Then
                 oWord.Selection.Find.Execute()
-                ' Clearing this means that in table mode the caller always gets
-                ' EmptyReturnString back (see the end of the function), not the first
-                ' activity's value.
+                ' This is set again from the first activity in the loop below, and that
+                ' value is returned to the caller.
                 sMergedValue = String.Empty
                 ' Despite its name, iColumnCount is used as a column index. Every activity's
                 ' value goes into this same column.
@@ -487,12 +486,14 @@ End Enum
                         ' (iRowCounter 1) goes to row 3 and the third to row 4. Without
                         ' AutoExpandWordTable, those rows must already exist in the table.
                         oWord.Selection.Tables(1).Cell(iRowCounter + 2, iColumnCount).Range.Text = StringValue
+                    Else
+                        sMergedValue = StringValue
                     End If
                     iRowCounter += 1
                 Next
             End If
 
-            ' An empty result, including every table-mode run, is returned as
+            ' An empty result, in either mode, is returned as
             ' EmptyReturnString so the caller can tell "merged but blank" from an empty or
             ' missing list.
             If sMergedValue = String.Empty Then sMergedValue = EmptyReturnString
