@@ -59,6 +59,7 @@ Partial Public Class MergeDocuments
     '   - If path file name is the same and not in use then delete
 
     Dim lIsNewWordObject As Boolean = False
+    Dim lTemplateOpened As Boolean = False
     Dim iEncoding As WordFileFormat
     Select Case SaveAsFileExt
       Case ".PDF" : iEncoding = WordFileFormat.wdFormatPDF
@@ -77,7 +78,7 @@ Partial Public Class MergeDocuments
       If oWord Is Nothing Then
           Try
             ' A False flag means the Finally block quits this Word instance. Only an instance
-            ' passed in by the caller, flagged True, is left running.
+            ' passed in by the caller or already running, flagged True, is left running.
             oWord = CreateObject("Word.Application")
             lIsNewWordObject = False
           Catch oCOMErr1 As System.Runtime.InteropServices.COMException
@@ -91,10 +92,10 @@ Partial Public Class MergeDocuments
 
       If oWord Is Nothing Then
           Try
-            ' An already running Word found this way is also flagged False, so it is quit when the
+            ' An already running Word found this way is flagged True, so it is left running when the
             ' merge ends.
             oWord = GetObject(, "Word.Application")
-            lIsNewWordObject = False
+            lIsNewWordObject = True
           Catch oCOMErr1 As System.Runtime.InteropServices.COMException
             MessageBox.Show("Error getting Word Application: " & oCOMErr1.Message, "GetObject:InteropServices COMException", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
           Catch exp As System.Exception
@@ -124,6 +125,7 @@ Partial Public Class MergeDocuments
       Else
         ' ConfirmConversions False keeps Word from asking about the file format.
         oWord.Documents.Open(TemplatePath, ConfirmConversions:=False)
+        lTemplateOpened = True
       End If
 
       'Rename the DOCVARIABLE Fields it must be done before the Variables are added
@@ -595,7 +597,7 @@ Partial Public Class MergeDocuments
       End If
 
       'Saving document to SaveAs file name
-      oWord.ActiveDocument.SaveAs2(FileName:=lTemplateSaveAsName, FileFormat:=10)
+      oWord.ActiveDocument.SaveAs2(FileName:=lTemplateSaveAsName, FileFormat:=If(SaveAsFileExt = ".PDF" OrElse SaveAsFileExt = ".DOCX" OrElse SaveAsFileExt = ".DOC" OrElse SaveAsFileExt = ".RTF", CInt(iEncoding), 10))
 
       If SaveRTF Then
         If Not lTemplateSaveAsName.ToUpper.EndsWith(".RTF") Then
@@ -614,11 +616,11 @@ Partial Public Class MergeDocuments
     Catch ex As System.Exception
       Throw ex
     Finally
-      ' The Finally block also runs on the early returns above. The document is closed without
-      ' saving further changes.
+      ' The Finally block also runs on the early returns above. Only the template opened here is
+      ' closed, without saving further changes; other documents of a running Word stay open.
       If oWord IsNot Nothing Then
         Try
-          oWord.ActiveDocument.Close(False)
+          If lTemplateOpened Then oWord.ActiveDocument.Close(False)
         Catch ex As System.Exception
           Throw ex
         End Try
