@@ -78,7 +78,7 @@ Partial Public Class MergeDocuments
            (FieldName.IndexOf("[ACTFIELD]COMPANY.") <> -1) Or
             (FieldName.IndexOf("[ACTFIELD]CUST_COMPANYTABLE") <> -1) Then
             'Company fields
-        ElseIf (FieldName.StartsWith("CONTACT.") <> -1) Then
+        ElseIf FieldName.StartsWith("CONTACT.") Then
             ' Text after the first "]" drops the "[ACTFIELD]" tag. With no "]", IndexOf gives -1
             ' and Substring(0) keeps the whole name.
             MergeValue = Gallanex.Common.Classes.Contacts.GetTableValueforMathFormula(HostFramework, FieldName.Substring(FieldName.IndexOf("]") + 1), CurrentContact, EmptyReturnString)
@@ -122,7 +122,7 @@ Partial Public Class MergeDocuments
                                 ' field name instead of an error.
                                 Try
                                     MergeValue = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(MyFieldDescriptor.GetValue(EntityToMerge), New RichTextBox)
-                                    MergeValue = """" + MyFieldDescriptor.GetValue(EntityToMerge) + """"
+                                    MergeValue = Convert.ToString(MyFieldDescriptor.GetValue(EntityToMerge))
 
                                     If MergeValue.ToUpper.StartsWith("{\RTF1") Then
                                         MergeValue = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(MyFieldDescriptor.GetValue(EntityToMerge), New RichTextBox)
@@ -140,6 +140,9 @@ Partial Public Class MergeDocuments
                                             MergeValue = MyFieldDescriptor.GetValue(EntityToMerge)
                                         End If
                                     End If
+                                    ' The converted text is wrapped in double quotes so the
+                                    ' formula reads it as one string literal.
+                                    MergeValue = """" & MergeValue & """"
                                 Catch ex As Exception
                                     MergeValue = MyFieldName
                                 End Try
@@ -277,10 +280,8 @@ Partial Public Class MergeDocuments
                 MergeValue = EmptyReturnString
             End If
         End If
-        If TypeOf MergeValue Is Object Then
-            If MergeValue Is Nothing Then
-                MergeValue = EmptyReturnString
-            End If
+        If MergeValue Is Nothing Then
+            MergeValue = EmptyReturnString
         End If
         Return MergeValue
     End Function
