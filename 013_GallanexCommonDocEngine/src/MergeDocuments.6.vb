@@ -76,10 +76,9 @@ Partial Public Class MergeDocuments
         ElseIf ((FieldName.IndexOf("[ACTFIELD]OBJ:OPPORTUNITY.") <> -1) Or (FieldName.IndexOf("[ACTFIELD]TBL_OPPORTUNITY.") <> -1) Or (FieldName.IndexOf("[ACTFIELD]CUST_OPPORTUNITYTABLE") <> -1) Or (FieldName.IndexOf("[ACTFIELD]CUST_OPPORTUNITYTABLE") <> -1)) Then
 
             Try
-                ' 26 is the length of "[ACTFIELD]OBJ:OPPORTUNITY." (10 + 16) and of
-                ' "[ACTFIELD]TBL_OPPORTUNITY.", so what remains is the field name after that
-                ' prefix.
-                ReturnValue = Gallanex.Common.Classes.Opportunities.GetValueMutable(HostFramework, FieldName.Substring(26), CurrentOpportunity, CurrentContact, Me.EmptyReturnString, PreferencesDataSet)
+                ' The text after the first "." is passed, so what remains is the field name
+                ' after the table prefix.
+                ReturnValue = Gallanex.Common.Classes.Opportunities.GetValueMutable(HostFramework, FieldName.Substring(FieldName.IndexOf(".") + 1), CurrentOpportunity, CurrentContact, Me.EmptyReturnString, PreferencesDataSet)
             Catch ex As Exception
                 ReturnValue = Me.EmptyReturnString
             End Try
@@ -316,7 +315,7 @@ Partial Public Class MergeDocuments
 
                                     ' Line feeds become carriage returns, so every line break
                                     ' in the merged text is a single CR.
-                                    ReturnValue = ReturnValue.Replace(vbLf, vbCr)
+                                    ReturnValue = ReturnValue.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
                                 End If
 
