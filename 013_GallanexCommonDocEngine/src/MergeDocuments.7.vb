@@ -238,7 +238,6 @@ Partial Public Class MergeDocuments
 
       Dim oCheck As Object = Nothing
       If oWord.Selection.Find.Execute = True Then 'Test If Find is successful 
-        oWord.Selection.Find.Execute() 'Calling the Find function of word
 
         ' Every item's value goes into this column of the first table around the selection, so
         ' the placeholder must sit inside a table cell.
@@ -266,7 +265,7 @@ Partial Public Class MergeDocuments
             Case "Name".ToUpper
               oCheck = oRecord.Name
             Case "Position".ToUpper
-              oCheck = iRow.ToString
+              oCheck = (iRow + 1).ToString
             Case "Cost".ToUpper, "PRODUCT_SERVICE.UNITCOST"
               oCheck = oRecord.Cost.ToString("c")
               Try
@@ -361,9 +360,13 @@ Partial Public Class MergeDocuments
                     Case Act.Framework.Database.FieldDataType.Currency
                       oCheck = String.Format("{0:c}", field.GetValue(oRecord))
                     Case Act.Framework.Database.FieldDataType.Rtf
-                      oCheck = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(CType(field.GetValue(oRecord), String), New System.Windows.Forms.RichTextBox)
+                      Using rtfBox As New System.Windows.Forms.RichTextBox
+                        oCheck = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(CType(field.GetValue(oRecord), String), rtfBox)
+                      End Using
                       If oCheck.ToUpper.StartsWith("{\RTF1") Then
-                        oCheck = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(oCheck, New System.Windows.Forms.RichTextBox)
+                        Using rtfBox As New System.Windows.Forms.RichTextBox
+                          oCheck = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(oCheck, rtfBox)
+                        End Using
                       ElseIf oCheck.ToUpper.StartsWith("<SPAN ") Then
                         oCheck = Gallanex.Common.Classes.RTF.ConvertHtmlToPlainText(oCheck)
                       ElseIf oCheck.ToUpper.StartsWith("<!DOCTYPE ") Then
@@ -396,6 +399,7 @@ Partial Public Class MergeDocuments
           End Select
 
           Dim blnAddRow As Boolean = True
+          If oCheck Is Nothing Then oCheck = EmptyReturnString
           ' The first item's text is not written into the table, because the returned value
           ' replaces the placeholder itself. Only an image for the first item is pasted here.
           ' Later items are written into row iRow + 2, which fixes the placeholder row at table
