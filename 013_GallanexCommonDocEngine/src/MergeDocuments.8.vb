@@ -135,14 +135,14 @@ Partial Public Class MergeDocuments
                             ' The "p" format multiplies by 100, so the stored discount is
                             ' divided by 100 first. A stored 15 becomes 0.15 and prints as
                             ' 15.00% under en-US. With "P" the value is formatted as stored,
-                            ' and any other format string keeps the text already set from the
-                            ' default.
+                            ' and any other format string is applied to the value as stored.
                             If (PerferenceFormat = "p") Then
                                 returnvalue = (IthItem.Discount / 100).ToString("p")
 
                             ElseIf (PerferenceFormat = "P") Then
                                 returnvalue = IthItem.Discount.ToString(PerferenceFormat)
                             Else
+                                returnvalue = IthItem.Discount.ToString(PerferenceFormat)
                             End If
 
                         Catch ex As Exception
@@ -156,7 +156,7 @@ Partial Public Class MergeDocuments
                             Dim PerferenceFormat As String
                             PerferenceFormat = Preferences.GetValue("AdjPrice.FormatString")
                             If PerferenceFormat = String.Empty Then
-                                Preferences.SetValue("AdjtPrice.FormatString", "c")
+                                Preferences.SetValue("AdjPrice.FormatString", "c")
                                 PerferenceFormat = "c"
                             End If
 
