@@ -369,6 +369,8 @@ Partial Public Class MergeDocuments
 				' 16 is wdStartOfRangeColumnNumber, so this is the column holding the matched
 				' field; every later child is written into that same column.
 				Dim StartTableCell As Integer = oWord.Selection.Information(16)
+				' 13 is wdStartOfRangeRowNumber, the row holding the matched field.
+				Dim StartTableRow As Integer = oWord.Selection.Information(13)
 
 				Dim rowint As Integer = 0
 
@@ -551,14 +553,14 @@ Partial Public Class MergeDocuments
 
 					If rowint <> 0 Then
 
-						' Cells are written only from the second child on, into row rowint + 2 of
-						' the first table in the selection. The second child (rowint 1) goes to
-						' row 3 and the third to row 4. The layout therefore assumes the merge
-						' field sits in row 2, and the first child reaches that row through the
-						' returned value rather than this write. If the row does not exist, Word
+						' Cells are written only from the second child on, into the row rowint
+						' rows below the merge field's row in the first table in the selection.
+						' The second child (rowint 1) goes to the row just below the field and the
+						' third to the one after. The first child reaches the field's row through
+						' the returned value rather than this write. If the row does not exist, Word
 						' raises an error that the per-cell Try does not catch, so it leaves
 						' through the outer handler.
-						oWord.Selection.Tables(1).Cell(rowint + 2, StartTableCell).Range.Text = cellText
+						oWord.Selection.Tables(1).Cell(StartTableRow + rowint, StartTableCell).Range.Text = cellText
 					End If
 
 					rowint = rowint + 1
