@@ -212,13 +212,14 @@ Partial Public Class MergeDocuments
                         Case 1
                             Return AList(0)
                         Case Else
-                            Dim frm As New frmSelectObject
-                            frm.PopulateActivities(AList)
-                            frm.Text = "Select Activity"
-                            If frm.ShowDialog() = DialogResult.OK Then
-                                _Activity = frm.ListBox1.SelectedItem
-                                Return _Activity
-                            End If
+                            Using frm As New frmSelectObject
+                                frm.PopulateActivities(AList)
+                                frm.Text = "Select Activity"
+                                If frm.ShowDialog() = DialogResult.OK Then
+                                    _Activity = frm.ListBox1.SelectedItem
+                                    Return _Activity
+                                End If
+                            End Using
                     End Select
                 End If
                 Return _Activity
@@ -548,9 +549,8 @@ Partial Public Class MergeDocuments
                 End If
 
                 ' If the activity links no company, this falls back to the contact's own company.
-                ' With no contact, the exception goes to the outer Catch, which logs it and skips
-                ' the entity lists below.
-                If _CurrentCompany Is Nothing Then
+                ' With no contact, the company stays Nothing.
+                If _CurrentCompany Is Nothing AndAlso Me.CurrentContact IsNot Nothing Then
                     Me.CurrentCompany = Companies.GetCompanyByGuid(Me.HostFramework, Me.CurrentContact.CompanyID)
 
                 End If
@@ -694,6 +694,7 @@ Partial Public Class MergeDocuments
             Me._CurrentGroup = Nothing
             Me._CurrentCompany = Nothing
             Me._CurrentOpportunity = Nothing
+            Me._Opportunity = Nothing
 
             Me._AttachedContact = Nothing
             Me._AttachedCompany = Nothing
