@@ -310,11 +310,12 @@ Public Class PreferencesDataSet
                  "Corrupted File", _
                           MessageBoxButtons.YesNo, _
                           MessageBoxIcon.Hand)
-          ' On No the file is left in place and is still rewritten below from what the data set
-          ' holds.
+          ' On No the file is left in place and is not rewritten.
           If aRspReply = Windows.Forms.DialogResult.Yes Then
             File.Delete(FileName)
             ResetTemplates = True
+          Else
+            Exit Sub
           End If
         End Try
 
