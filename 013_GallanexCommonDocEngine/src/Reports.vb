@@ -273,7 +273,7 @@ Public Class Reports
                                 If rptACT Is Nothing Then
                                     drAutoRunRow2("SQLRunCriteriaAppend") = CStr("[" & entityName & "].[" & entityName & "ID] = '" & CurrentSubEntityItem.ID.ToString & "'")
                                 Else
-                                    If rptACT.QueryString.Contains(entityName & "ID") Then
+                                    If rptACT.QueryString.Contains((entityName & "ID").ToUpper) Then
                                         drAutoRunRow2("SQLRunCriteriaAppend") = CStr("[" & entityName & "].[" & entityName & "ID] = '" & CurrentSubEntityItem.ID.ToString & "'")
                                     End If
                                 End If
