@@ -72,8 +72,12 @@ Public Class PrinterApi
 
     'special member
     Public Shared Function GetDefPrinter() As String
-        Dim sb As New StringBuilder(32)
-        GetDefaultPrinter(sb, 32)
+        Dim size As Integer = 32
+        Dim sb As New StringBuilder(size)
+        If GetDefaultPrinter(sb, size) = 0 Then
+            sb = New StringBuilder(size)
+            GetDefaultPrinter(sb, size)
+        End If
         Return sb.ToString()
     End Function
 
