@@ -44,8 +44,8 @@ Partial Public Class frmDialogPrintEntity
         Get
             ' Returns the CheckState enum converted to a string, so callers get its numeric value,
             ' for example "1" for Checked, "0" for Unchecked and "2" for Indeterminate, not a
-            ' name. The value comes from chkCreateHistory, not chkAttach.
-            Return chkCreateHistory.CheckState
+            ' name. The value comes from chkAttach.
+            Return chkAttach.CheckState
         End Get
     End Property
     Public ReadOnly Property xxxActionBefore() As String
