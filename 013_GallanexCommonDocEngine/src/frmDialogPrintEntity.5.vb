@@ -60,6 +60,7 @@ Partial Public Class frmDialogPrintEntity
 
 
                 Dim md As New MergeDocuments(HostApplication, HostFramework, CurrentContact)
+                Try
 
                 If TemplateExtensions.ToUpper = "TPL" Then
                     ' Two spellings of the blank template file are tried. If neither exists, the
@@ -83,10 +84,6 @@ Partial Public Class frmDialogPrintEntity
 
 
                     End If
-                    ' The progress bar and merge object are closed once the TPL branch has
-                    ' finished.
-                    md.ProgressBarClose()
-                    md.Dispose(True)
                 Else
                     Dim sourceFileName As String = Application.StartupPath & "\Plugins\Gallanex Computing\\BlankTemplates\_Blank.DOC"
                     If Not File.Exists(sourceFileName) Then
@@ -108,13 +105,19 @@ Partial Public Class frmDialogPrintEntity
                         End If
                     End If
                 End If
+                Finally
+                    ' The progress bar and merge object are closed once either branch has
+                    ' finished.
+                    md.ProgressBarClose()
+                    md.Dispose(True)
+                End Try
                 ' The list is rebuilt so the new file appears before the code tries to select it.
                 Me.PopulateListTemplates()
 
                 ' Select item in list
 
                 For Each Item As DevExpress.XtraEditors.Controls.ImageListBoxItem In lstTemplates.Items
-                    If Item.Value.ToString.ToUpper = dialog.TextBox1.Text.ToUpper Then
+                    If Item.Value.ToString.ToUpper = (dialog.TextBox1.Text.Trim & "." & TemplateExtensions).ToUpper Then
                         lstTemplates.SelectedItem = Item
                         Exit For
                     End If
@@ -278,6 +281,7 @@ Partial Public Class frmDialogPrintEntity
 
 
     Private Sub uiBtnDuplicate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnDuplicate.Click
+        Try
 
         Dim TemplateLocation As String = String.Empty
 
@@ -301,6 +305,9 @@ Partial Public Class frmDialogPrintEntity
             System.IO.File.Copy(TemplateNameAndPathExisting, TemplateNameAndPath)
             Me.PopulateListTemplates()
         End If
+        Catch ex As Exception
+            LogError.Write(ex, "uiBtnDuplicate_Click")
+        End Try
     End Sub
 
 
@@ -457,6 +464,8 @@ Partial Public Class frmDialogPrintEntity
 
 
         Catch ex As Exception
+            RemoveHandler lstTemplates.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
+            AddHandler lstTemplates.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
             LogError.Write(ex, "LoadListTemplates:DOCS")
         End Try
 
