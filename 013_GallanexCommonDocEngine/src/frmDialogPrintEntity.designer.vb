@@ -548,7 +548,7 @@ Partial Class frmDialogPrintEntity
         '
         Me.uiBtnNew.DropDownArrowStyle = DevExpress.XtraEditors.DropDownArrowStyle.Hidden
         Me.uiBtnNew.ImageOptions.ImageIndex = 0
-        Me.uiBtnNew.ImageOptions.ImageList = Me.ImageList1
+        Me.uiBtnNew.ImageOptions.ImageList = Me.imgButtons
         Me.uiBtnNew.ImageOptions.Location = DevExpress.XtraEditors.ImageLocation.MiddleRight
         Me.uiBtnNew.Location = New System.Drawing.Point(84, 41)
         Me.uiBtnNew.LookAndFeel.UseDefaultLookAndFeel = False
