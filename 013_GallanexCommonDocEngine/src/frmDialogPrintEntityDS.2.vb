@@ -50,8 +50,8 @@ Partial Public Class frmDialogPrintEntityDS
             ElseIf HostFramework.Users.GetUser(HostFramework.Contacts.GetMyRecord.ID).Role = HostFramework.Roles.Role_Standard Then
                 CurrentUserSecurityRole = SecurityRoles.Standard
             Else
-                '...just in case this function is called off the startup screen
-                CurrentUserSecurityRole = SecurityRoles.Administrator
+                '...the Restricted role, the one ACT role not checked above
+                CurrentUserSecurityRole = SecurityRoles.Restricted
             End If
 
             If Not System.IO.File.Exists(TemplateNameAndPath) Then
@@ -91,12 +91,12 @@ Partial Public Class frmDialogPrintEntityDS
                     End If
 
                     QueryBuilder1.SQL = Report.QueryString
-                    ' If parsing fails, QueryStatistics keeps its value from the last call, or
-                    ' Nothing on the first call, and that value is still passed on to the list
-                    ' control.
+                    ' If parsing fails, the error is passed on and the list control is not
+                    ' updated.
                     QueryStatistics = QueryBuilder1.QueryStatistics
                 Catch ex As Exception
                     LogError.Write(ex, "frmReportDesigner:QueryStatistics")
+                    Throw
                 End Try
 
                 'Check if the pane is empty
