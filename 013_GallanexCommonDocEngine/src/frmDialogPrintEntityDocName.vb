@@ -99,14 +99,15 @@ Partial Public Class frmDialogPrintEntityDocName
             Dim iIndex = 0
             Select Case defaultEntity.ToUpper
                 Case "CONTACT"
-                    iIndex = 0
-                Case "COMPANY"
                     iIndex = 1
+                Case "COMPANY"
+                    iIndex = 0
                 Case "GROUP"
                     iIndex = 2
                 Case "OPPORTUNITY"
                     iIndex = 3
             End Select
+            lstTables.SelectedIndex = iIndex
         Catch ex As Exception
             LogError.Write(ex, "PopulateTableList")
         End Try
