@@ -139,7 +139,7 @@ Public Class frmDialogPrintv12
         ' Kept in its own Try so the dialog is still filled when the migration above fails.
         Try
             RefreshControls()
-            gDocumentSubject = cDocumentSubject
+            gDocumentSubject = If(cDocumentSubject = String.Empty AndAlso cOpportunity IsNot Nothing, cOpportunity.Name, cDocumentSubject)
             ' Recomputed here because a template selected during RefreshControls built the name
             ' before gDocumentSubject was set.
             txtDocumentname.Text = ReturnDocumentName()
@@ -349,6 +349,7 @@ Public Class frmDialogPrintv12
                         oContactCurrent = ListBoxContacts.CheckedItems.Item(0)
                         Document.OpportunityCreateFromTemplate(HostApplication, HostFramework, cOpportunity, oContactCurrent, Me.Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString, txtDocumentname.Text, chkCreateHistory.Checked,
                         chkAttach.Checked, cboBefore.SelectedIndex, cboAfter.SelectedIndex, bIsLineItemAutoExpand, PreferencesPrint, bEnsureActivityDate)
+                        Exit For
                     Else
                         Dim oContactCurrent As Contact = Nothing
                         Dim oContactList As ContactList = Nothing
@@ -357,8 +358,9 @@ Public Class frmDialogPrintv12
                         If oContactList.Count > 0 Then
                             oContactCurrent = oContactList.Item(0)
                         End If
-                        Document.OpportunityCreateFromTemplate(HostApplication, HostFramework, cOpportunity, ItemChecked, Me.Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString, txtDocumentname.Text, chkCreateHistory.Checked,
+                        Document.OpportunityCreateFromTemplate(HostApplication, HostFramework, cOpportunity, oContactCurrent, Me.Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString, txtDocumentname.Text, chkCreateHistory.Checked,
                         chkAttach.Checked, cboBefore.SelectedIndex, cboAfter.SelectedIndex, bIsLineItemAutoExpand, PreferencesPrint, bEnsureActivityDate)
+                        Exit For
                     End If
 
                 End If
@@ -393,7 +395,7 @@ Public Class frmDialogPrintv12
     Private Sub AddTemplate()
         Try
 
-            Dim InputBoxPrompt As New frmDataEntryTextBox
+            Using InputBoxPrompt As New frmDataEntryTextBox
             InputBoxPrompt.label1.Text = "Enter new template name"
             InputBoxPrompt.Text = "Template name"
 
@@ -439,7 +441,7 @@ Public Class frmDialogPrintv12
 
                 If Not File.Exists(sourceFile) Then
                     'Create the document when the blank template does not exist
-                    oMerge.DocumentCreate(HostApplication, templateDestination, oContactList(0), True, False, "Opportunity", PreferencesPrint)
+                    oMerge.DocumentCreate(HostApplication, templateDestination, If(oContactList.Count > 0, oContactList(0), Nothing), True, False, "Opportunity", PreferencesPrint)
                 Else
                     IO.File.Copy(sourceFile, templateDestination, True)
                     Dim rsp As DialogResult = MessageBox.Show(InputBoxPrompt.TextBox1.Text.Trim & " was created. " & vbCr & "Do you want to edit it now?                                                 ", "Edit Template", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
@@ -463,6 +465,7 @@ Public Class frmDialogPrintv12
                     End If
                 Next
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "AddNewTemplate")
         End Try
@@ -544,7 +547,7 @@ Public Class frmDialogPrintv12
 
 
                 'Set up the dialog box
-                Dim InputBoxPrompt As New frmDataEntryTextBox
+                Using InputBoxPrompt As New frmDataEntryTextBox
                 InputBoxPrompt.label1.Text = "Enter new template name"
                 InputBoxPrompt.Text = "Duplicate Template"
 
@@ -558,7 +561,7 @@ Public Class frmDialogPrintv12
                     Dim sCurrentFName As String = Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString
 
                     'Store the new file name
-                    Dim sNewFName As String = Preferences.PreferenceFolderShared + InputBoxPrompt.TextBox1.Text.Trim + "." + Computer.JustExtension(lstTemplates.SelectedItem.value.ToString)
+                    Dim sNewFName As String = Preferences.PreferenceFolderShared + InputBoxPrompt.TextBox1.Text.Trim + Computer.JustExtension(lstTemplates.SelectedItem.value.ToString)
 
                     'Copy the file
                     System.IO.File.Copy(sCurrentFName, sNewFName)
@@ -566,7 +569,7 @@ Public Class frmDialogPrintv12
                     'Update list
                     LoadListTemplates()
                 End If
-
+                End Using
             End If
         Catch ex As Exception
             LogError.Write(ex, "btnDup_Click")
