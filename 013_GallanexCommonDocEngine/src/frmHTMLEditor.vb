@@ -203,6 +203,16 @@ Public Class frmHTMLEditor
             cssParser.SetValue("border-color", frm.txtBorderColor.Text)
             cssParser.SetValue("border-width", CStr(frm.cboBorderWidth.SelectedItem))
             cssParser.SetValue("border-style", CStr(frm.cboBorderStyle.SelectedItem))
+            If element Is Nothing Then
+                element = htmlEditControl1.InsertHTMLElement("table")
+                Dim tbody As HtmlElement = element.AppendChild(oEdit.Document.CreateElement("TBODY"))
+                For r As Integer = 1 To CInt(Val(frm.txtRows.Text))
+                    Dim newRow As HtmlElement = tbody.AppendChild(oEdit.Document.CreateElement("TR"))
+                    For c As Integer = 1 To CInt(Val(frm.txtColumns.Text))
+                        newRow.AppendChild(oEdit.Document.CreateElement("TD"))
+                    Next
+                Next
+            End If
             element.Style = cssParser.InlineCss
             If frm.chkApplyCellProperties.Checked Then
                 ' Starting from an empty style means each cell's inline style is replaced
@@ -273,9 +283,8 @@ Public Class frmHTMLEditor
                 SaveDocument()
             ElseIf e.Keys.Keycode = Keys.O AndAlso e.Keys.Control Then
                 e.Cancel = True
-                ' Unlike the Open button, this skips the "Save Changes?" prompt and relies on the
-                ' save inside OpenDocument.
-                OpenDocument()
+                ' Goes through the Open button, so the "Save Changes?" prompt applies here too.
+                openToolStripButton_Click(Me, Nothing)
             ElseIf e.Keys.Keycode = Keys.N AndAlso e.Keys.Control Then
                 e.Cancel = True
                 newToolStripButton_Click(Me, Nothing)
@@ -369,7 +378,9 @@ Public Class frmHTMLEditor
         End If
         Dim dlg As New SaveFileDialog With {.Filter = "HTML Files|*.html", .OverwritePrompt = True}
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            Return SaveHTMLFile(dlg.FileName)
+            If Not SaveHTMLFile(dlg.FileName) Then Return False
+            DocumentNameAndPath = dlg.FileName
+            Return True
         Else
             Return False
         End If
@@ -387,8 +398,6 @@ Public Class frmHTMLEditor
         Dim dlg As New OpenFileDialog With {.Filter = "HTML files (*.html)|*.html|HTM files (*.htm)|*.htm|All files (*.*)|*.*", .CheckFileExists = True, .Multiselect = False}
         dlg.InitialDirectory = Computer.JustPath(Me.DocumentNameAndPath)
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            'Save the current file
-            SaveDocument()
             LoadHTMLFile(dlg.FileName)
         End If
     End Sub
@@ -544,6 +553,7 @@ Public Class frmHTMLEditor
         'Build an email
         Dim contents As String = oEdit.DocumentHTML
         Dim message As New System.Net.Mail.MailMessage()
+        Try
         message.[To].Add(New System.Net.Mail.MailAddress("you@your.address"))
         message.From = New System.Net.Mail.MailAddress("someone@their.address")
         message.Subject = "Test Subject"
@@ -578,7 +588,7 @@ Public Class frmHTMLEditor
 
 
         'send the text version
-        Dim plainView As System.Net.Mail.AlternateView = System.Net.Mail.AlternateView.CreateAlternateViewFromString(oEdit.Document.Body.InnerText, System.Text.Encoding.ASCII, "text/plain")
+        Dim plainView As System.Net.Mail.AlternateView = System.Net.Mail.AlternateView.CreateAlternateViewFromString(oEdit.Document.Body.InnerText, System.Text.Encoding.UTF8, "text/plain")
 
         message.AlternateViews.Add(plainView)
 
@@ -588,8 +598,10 @@ Public Class frmHTMLEditor
         Dim smtp = New System.Net.Mail.SmtpClient("mysmtphost") With {.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.SpecifiedPickupDirectory, .PickupDirectoryLocation = Application.StartupPath & "/SMTPPickupFolder"}
 
         smtp.Send(message)
-
-        oEdit.DocumentHTML = contents
+        Finally
+            oEdit.DocumentHTML = contents
+            message.Dispose()
+        End Try
 
         MessageBox.Show("Successfully saved to " & vbCrLf & vbCrLf & " " & Application.StartupPath & "/SMTPPickupFolder")
     End Sub
@@ -667,8 +679,6 @@ Public Class frmHTMLEditor
                                 value = CStr(fld.GetValue(cContact))
                                 If value.StartsWith("<!DOCTYPE html") Then value = RTF.ConvertHTMLtoTXT(value)
                                 If value.ToString.Contains("</span>") Then value = RTF.ConvertSpantoTXT(value)
-
-                                value = RTF.ConvertRTFtoTXT(CStr(fld.GetValue(cContact)), New System.Windows.Forms.RichTextBox)
 
                                 If value.ToUpper.StartsWith("{\RTF1") Then
                                     value = RTF.ConvertRTFtoTXT(CStr(fld.GetValue(cContact)), New System.Windows.Forms.RichTextBox)
