@@ -10,9 +10,10 @@ Public Class frmHTMLPreview
 
         ' Only a bare "<body>" tag matches; a tag with attributes falls through and the whole file
         ' is shown.
-        If FileContent.IndexOf("<body>", StringComparison.OrdinalIgnoreCase) > 0 Then
+        If FileContent.IndexOf("<body>", StringComparison.OrdinalIgnoreCase) >= 0 Then
             Dim StartPoint As Integer = FileContent.IndexOf("<body>", StringComparison.OrdinalIgnoreCase)
             Dim EndPoint As Integer = FileContent.IndexOf("</body>", StringComparison.OrdinalIgnoreCase)
+            If EndPoint < 0 Then EndPoint = FileContent.Length
             ' Six is the length of "<body>". For "<html><body>Hi</body>", StartPoint is 6,
             ' EndPoint 14, giving Substring(12, 2) = "Hi".
             HtmlEditControl1.DocumentHTML = FileContent.Substring(StartPoint + 6, EndPoint - StartPoint - 6)
