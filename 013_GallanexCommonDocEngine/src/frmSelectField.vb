@@ -195,9 +195,8 @@ Public Class frmSelectField
             lstFields.DataSource = Nothing
 
             For Each Item As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetFieldDescriptors
-                ' Descriptor objects are added here, so the list shows DisplayName while
-                ' GetFieldName uses the object's ToString.
-                lstFields.Items.Add(Item)
+                ' Adding the DisplayName strings makes GetFieldName return exactly the text shown.
+                lstFields.Items.Add(Item.DisplayName)
             Next
 
             lstFields.DisplayMember = "DisplayName"
@@ -241,7 +240,7 @@ Public Class frmSelectField
             lstFields.DataSource = Nothing
 
             For Each Item As Act.Framework.MutableEntities.MutableEntityFieldDescriptor In HostFramework.Opportunities.GetFieldDescriptors
-                lstFields.Items.Add(Item)
+                lstFields.Items.Add(Item.DisplayName)
             Next
 
             lstFields.DisplayMember = "DisplayName"
