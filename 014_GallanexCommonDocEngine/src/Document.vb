@@ -214,6 +214,8 @@ Public Class Document
 						'as this is an administration function.
 						strFullPathToDoc = ConvertToPDF(strFullPathToDoc, System.IO.Path.GetTempPath & sNewDocumentName & ".PDF")
 						If strFullPathToDoc Is Nothing Then
+							Mdoc.ProgressBarClose()
+							Mdoc.Dispose(True)
 							Exit Sub
 						End If
 					End If
@@ -259,7 +261,7 @@ Public Class Document
 								' falls back to the new document name when the merge supplied
 								' none.
 								If A.ACTVersion.Major > 10 Then
-									Email.SendEmailviaOutLook(cContact, IIf(strHTMLMessageBodyContent <> String.Empty, strHTMLMessageBodyContent, "cOpportunity.EmailBody"), IIf(Mdoc.EmailSubjectLine <> String.Empty, Mdoc.EmailSubjectLine, sNewDocumentName), lCreateHistory, False, False, oSupFile.FileName, True)
+									Email.SendEmailviaOutLook(cContact, IIf(strHTMLMessageBodyContent <> String.Empty, strHTMLMessageBodyContent, String.Empty), IIf(Mdoc.EmailSubjectLine <> String.Empty, Mdoc.EmailSubjectLine, sNewDocumentName), lCreateHistory, False, False, oSupFile.FileName, True)
 								Else
 									Mdoc.DocumentEmail(cContact, strHTMLMessageBodyContent, Mdoc.EmailSubjectLine, True, False, oSupFile.FileName, True)
 								End If
@@ -423,6 +425,8 @@ Public Class Document
 						'as this is an administration function.
 						strFullPathToDoc = ConvertToPDF(strFullPathToDoc, System.IO.Path.GetTempPath & NewDocumentName & ".PDF")
 						If strFullPathToDoc Is Nothing Then
+							Mdoc.ProgressBarClose()
+							Mdoc.Dispose(True)
 							Exit Sub
 						End If
 					End If
