@@ -42,8 +42,8 @@ Public Class Email
 
          ' Preview creates a draft for the user instead of sending.
          If lPreview Then
-            UIEmailManager.CreateEmailDraft(cContact, "FIELDNAME", sMessageBody, CType(sEmailSubject, Act.Framework.Preferences.Enums.EmailCreateHistoryType), _
-            CType(ACTHistType, Boolean), lReturnReceipt, collection)
+            UIEmailManager.CreateEmailDraft(cContact, "FIELDNAME", sMessageBody, sEmailSubject, _
+            CBool(ACTHistType), lReturnReceipt, collection)
          Else
             'Email the contact
             UIEmailManager.SendEmailToContact(cContact, sMessageBody, _
@@ -86,8 +86,8 @@ Public Class Email
 
          ' Preview creates a draft for the user instead of sending.
          If lPreview Then
-            UIEmailManager.CreateEmailDraft(cContact, "FIELDNAME", sMessageBody, CType(sEmailSubject, Act.Framework.Preferences.Enums.EmailCreateHistoryType), _
-            CType(ACTHistType, Boolean), lReturnReceipt, collection)
+            UIEmailManager.CreateEmailDraft(cContact, "FIELDNAME", sMessageBody, sEmailSubject, _
+            CBool(ACTHistType), lReturnReceipt, collection)
          Else
             'Email the contact
             UIEmailManager.SendEmailToContact(cContact, sMessageBody, _
@@ -295,11 +295,12 @@ Public Class Email
 
             If HTMLFormat Then
                .BodyFormat = Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatHTML
+               .HTMLBody = sEmailBody
             Else
                .BodyFormat = Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatPlain
+               .Body = sEmailBody
             End If
 
-            .HTMLBody = sEmailBody
             ' The attachment string is split on commas, with the double-quote character passed as
             ' the quote argument.
             For Each oAttachment As MySection In SplitDelimitedLine(sAttachments, ",", Chr(34))
