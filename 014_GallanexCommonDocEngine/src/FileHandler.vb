@@ -300,7 +300,7 @@ Friend Class FileHandler
                     Me.m_TextControl.Load(Me.DocumentFileName, FormatTemplate, loadsettings)
                 ElseIf Me.m_DocumentFileName.ToLower.EndsWith(".tpl") Then
                     Try
-                        Me.m_TextControl.Load(Me.DocumentFileName, FormatTemplate)
+                        Me.m_TextControl.Load(Me.DocumentFileName, FormatTemplate, loadsettings)
                     Catch ex As Exception
                         ' A .tpl file that does not load as a template is retried with
                         ' auto-detection.
@@ -407,7 +407,11 @@ Friend Class FileHandler
                 SaveFile.RestoreDirectory = True
 
                 If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    m_TextControl.Save(SaveFile.FileName, FormatTemplate, SaveSettings)
+                    If SaveFile.FilterIndex = 2 Then
+                        m_TextControl.Save(SaveFile.FileName, FormatHtml, SaveSettings)
+                    Else
+                        m_TextControl.Save(SaveFile.FileName, FormatTemplate, SaveSettings)
+                    End If
                 End If
             ElseIf Me.InXMLMode Then
                 ' With no file name, the control shows its own save dialog limited to the given
@@ -472,7 +476,7 @@ Friend Class FileHandler
 
 
             If Me.InXMLMode Then
-                m_TextControl.Save(FileNameAndPath, XMLModeSaveTypes, exportsettings)
+                m_TextControl.Save(FileNameAndPath, FormatPdf, exportsettings)
             Else
                 m_TextControl.Save(FileNameAndPath, FormatPdf, exportsettings)
             End If
@@ -529,6 +533,7 @@ Friend Class FileHandler
             If dt.TargetName = "ACTEmailSubjectLine" Then
                 ' TargetName is the fixed key; Name carries the subject text.
                 dt.Name = Me.SubjectLineTextBox.Text
+                bfound = True
                 Exit For
             End If
         Next
@@ -544,7 +549,7 @@ Friend Class FileHandler
             End If
             m_TextControl.InputPosition = New TXTextControl.InputPosition(1, 1, 0)
             m_TextControl.DocumentTargets.Add(dtx)
-        ElseIf Me.SubjectLineTextBox.Text <> String.Empty Then
+        ElseIf dt.Name <> Me.SubjectLineTextBox.Text Then
             MessageBox.Show("Could not save the subject line. Reason: ACTEmailSubjectLine was not a traget in the document. " & Me.SubjectLineTextBox.Text, "Subject Line", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
     End Sub
