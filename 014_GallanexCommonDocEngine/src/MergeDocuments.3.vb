@@ -43,7 +43,7 @@ Partial Class MergeDocuments
             Case ".TPL"
                 FileFormatFlag = WordFileFormat.wdFormatDocument
             Case ".TXT"
-                FileFormatFlag = WordFileFormat.wdFormatHTML
+                FileFormatFlag = WordFileFormat.wdFormatText
             Case ".DOC"
                 FileFormatFlag = WordFileFormat.wdFormatDocument
             Case ".DOCX"
@@ -191,7 +191,7 @@ Partial Class MergeDocuments
 
                                     Dim entMgr As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(HostFramework, strCustomEntityType)
                                     Dim entList As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityList(entMgr, Me.CurrentContact, Nothing, Nothing)
-                                    Dim entCustomSub As Gallanex.Common.Classes.CustomSubEntityGallanex = entList.Item(0)
+                                    Dim entCustomSub As Gallanex.Common.Classes.CustomSubEntityGallanex = If(entList.Count > 0, entList.Item(0), Nothing)
 
 
                                     strLookup = strLookup.Replace("&#32;", " ")
@@ -280,6 +280,7 @@ Partial Class MergeDocuments
                                 ' stopping the merge.
                                 var.Value = ""
                             Catch ex As Exception
+                                LogError.Write(ex, "MergeTemplateWORD")
                                 var.Value = ""
                             End Try
                         End If
@@ -342,7 +343,7 @@ Partial Class MergeDocuments
                                     ' Wraps to the start so that matches above the cursor are
                                     ' found too. The loop ends once no copy of the placeholder
                                     ' remains.
-                                    .Wrap = WdContinue.wdContinueList
+                                    .Wrap = WdFindWrap.wdFindContinue
                                     Do While .Execute = True
                                         appWord.Selection.Select()
                                         var.Value = " "
@@ -399,7 +400,9 @@ Partial Class MergeDocuments
 
             End Try
 
-            appWord.Quit(Nothing)
+            If appWord IsNot Nothing Then
+                appWord.Quit(Nothing)
+            End If
             'releasing Word application from memory
             appWord = Nothing
             ProgressBarClose()
