@@ -127,13 +127,12 @@ Partial Public Class MergeDocuments
             While RawTextString.IndexOf(LeftBracket) <> -1
                 l = -1 : r = -1
                 l = RawTextString.IndexOf(LeftBracket)
-                r = RawTextString.IndexOf(RightBracket)
+                r = RawTextString.IndexOf(RightBracket, l + LeftBracket.Length)
                 If (l <> -1 And r <> -1) Then
-                    ' The length works out only when both brackets have the same length, as in
-                    ' the pairs passed here (2 or 8 characters). For example, "Hi <<Name>>"
+                    ' The right bracket is searched for after the left one. For example, "Hi <<Name>>"
                     ' gives l=3 and r=9, so the length is 9-3-2=4 and the field is "Name".
-                    Dim strACTField As String = RawTextString.Substring(l + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - l - RightBracket.Length)
-                    RawTextString = RawTextString.Replace(LeftBracket & strACTField & RightBracket, MergeACTField(strACTField, strACTField, Entity))
+                    Dim strACTField As String = RawTextString.Substring(l + LeftBracket.Length, r - l - LeftBracket.Length)
+                    RawTextString = RawTextString.Replace(LeftBracket & strACTField & RightBracket, MergeACTField(strACTField, strACTField, cSubItem))
                 Else
                     Exit While
                 End If
