@@ -101,7 +101,7 @@ Partial Public Class MergeDocuments
 
             '/// If we dont have a header.
             '/// We Must asume default was not changed. "2"
-            If COLCost = -1 And COLDiscount = -1 And _
+            If COLCost = -1 And COLDiscount = -1 And COLAdjPrice = -1 And _
                 COLItemNum = -1 And COLName = -1 And _
                 COLPosition = -1 And COLPrice = -1 And COLQuantity = -1 And _
                 COLTotal = -1 Then
@@ -196,10 +196,10 @@ Partial Public Class MergeDocuments
                 If COLAdjPrice <> -1 Then
                     Try
                         Dim AdjPriceFormat As String = Gallanex.Common.DocEngine.Preferences.GetValue("AdjPrice.FormatString")
-                        If AdjPriceFormat = String.Empty Then Gallanex.Common.DocEngine.Preferences.SetValue("AdjPrice.FormatString", "p") : AdjPriceFormat = "p"
+                        If AdjPriceFormat = String.Empty Then Gallanex.Common.DocEngine.Preferences.SetValue("AdjPrice.FormatString", "c") : AdjPriceFormat = "c"
                         tbl.Cells(Row, COLAdjPrice).Text = oli.DiscountPrice.ToString(AdjPriceFormat)
                     Catch ex As Exception
-                        tbl.Cells(Row, COLAdjPrice).Text = oli.DiscountPrice.ToString("p")
+                        tbl.Cells(Row, COLAdjPrice).Text = oli.DiscountPrice.ToString("c")
                     End Try
                 End If
 
@@ -295,10 +295,11 @@ Partial Public Class MergeDocuments
 
         Else
 
-            ' A token that still carries the [ACTFIELD] prefix never starts with "CONTACT.", so it
-            ' takes this branch. The field passed on is everything after the first "]". With no
-            ' "]", IndexOf is -1 and the whole token is passed.
-            If Not FieldName.StartsWith("CONTACT.") Then
+            ' Only a token that starts with "CONTACT." takes this branch; a token that still
+            ' carries the [ACTFIELD] prefix goes to the entity lookup below. The field passed on
+            ' is everything after the first "]". With no "]", IndexOf is -1 and the whole token
+            ' is passed.
+            If FieldName.StartsWith("CONTACT.") Then
 
                 [return] = Contacts.GetTableValueforMathFormula(HostFramework,
                                                                FieldName.Substring(FieldName.IndexOf("]") + 1),
@@ -348,7 +349,7 @@ Partial Public Class MergeDocuments
 
                                     Try
                                         [return] = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(CType(DuckingFieldDescriptor.GetValue(EntityToMerge), String), New System.Windows.Forms.RichTextBox)
-                                        [return] = """" + DuckingFieldDescriptor.GetValue(EntityToMerge) + """"
+                                        [return] = """" + CType([return], String) + """"
                                     Catch ex As Exception
                                         ' When the memo value cannot be read, the bare field name
                                         ' is returned so it stays visible in the result.
@@ -493,7 +494,7 @@ Partial Public Class MergeDocuments
         ' An empty string from any branch becomes EmptyReturnString before returning.
         If TypeOf ([return]) Is String Then If [return].ToString = String.Empty Then [return] = EmptyReturnString
 
-        If TypeOf ([return]) Is Object Then If [return] Is Nothing Then [return] = EmptyReturnString
+        If [return] Is Nothing Then [return] = EmptyReturnString
 
         Return [return]
 
