@@ -215,8 +215,8 @@ Partial Public Class MergeDocuments
                         Case FieldDataType.Memo
                             '11273 Rich Text Changes
                             Try
-                                MergeValue = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(FieldDescriptor.GetValue(EntityToMerge), New System.Windows.Forms.RichTextBox)
                                 MergeValue = FieldDescriptor.GetValue(EntityToMerge)
+                                MergeValue = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(MergeValue, New System.Windows.Forms.RichTextBox)
 
                             Catch exNote As Exception
                                 MergeValue = EmptyReturnString
