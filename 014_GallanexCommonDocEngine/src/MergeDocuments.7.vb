@@ -286,7 +286,6 @@ Partial Public Class MergeDocuments
 			oWord.Selection.Find.MatchSoundsLike = False
 			oWord.Selection.Find.MatchAllWordForms = False
 			If oWord.Selection.Find.Execute = True Then
-				oWord.Selection.Find.Execute()
 
 				Dim iOppColumn As Integer
 				' Read once after the find. Every cell written below uses this column, so the
