@@ -83,9 +83,10 @@ Partial Public Class MergeDocuments
                 EntityListChildManager = CustomSubEntity.GetEntityManager(HostFramework, ChildListName)
                 If EntityListChildManager Is Nothing Then
                     ' The message only informs and execution carries on. The list is reloaded only
-                    ' when a manager exists, so without one EntityListChild keeps whatever it held
-                    ' before.
+                    ' when a manager exists, so without one EntityListChild is cleared and nothing
+                    ' is merged.
                     MessageBox.Show("EntityListChildManager Is Nothing =" & ChildListName.ToString)
+                    EntityListChild = Nothing
                 End If
                 Dim sortCriteria(0) As Act.Shared.Collections.SortCriteria
                 Dim fdSortByField As CustomEntityFieldDescriptor = Nothing
@@ -274,6 +275,7 @@ Partial Public Class MergeDocuments
 
                 ' The column of the selected field. Every later item is written into this column.
                 Dim f1 As Integer = oWord.Selection.Information(CInt(Word.WdInformation.wdStartOfRangeColumnNumber))
+                Dim r1 As Integer = oWord.Selection.Information(CInt(Word.WdInformation.wdStartOfRangeRowNumber))
 
                 Dim Count As Integer = 0
                 Dim SingleRowString As String = String.Empty
@@ -294,7 +296,9 @@ Partial Public Class MergeDocuments
                             Select Case descriptor.ACTFieldType
                                 Case Act.Framework.Database.FieldDataType.CHARACTER_LARGE_OBJECT
                                     Try
-                                        SingleRowString = Classes.RTF.ConvertRTFtoTXT(descriptor.GetValue(Entity), New System.Windows.Forms.RichTextBox)
+                                        Using rtb As New System.Windows.Forms.RichTextBox
+                                            SingleRowString = Classes.RTF.ConvertRTFtoTXT(descriptor.GetValue(Entity), rtb)
+                                        End Using
                                     Catch ex As Exception
                                         SingleRowString = EmptyReturnString
                                     End Try
@@ -389,12 +393,12 @@ Partial Public Class MergeDocuments
                     Catch ex As Exception
                         SingleRowString = ex.Message
                     End Try
-                    ' Row index Count + 2 assumes the field sits in row 2 under a single header
-                    ' row, e.g. the second item (Count 1) goes to row 3. This write happens even
+                    ' Row index r1 + Count counts from the row of the field, e.g. with the field
+                    ' in row 2 the second item (Count 1) goes to row 3. This write happens even
                     ' when AutoExpandWordTable is False, so those rows must already exist in the
                     ' first table of the selection.
                     If Count <> 0 Then
-                        oWord.Selection.Tables(1).Cell(Count + 2, f1).Range.Text = SingleRowString
+                        oWord.Selection.Tables(1).Cell(r1 + Count, f1).Range.Text = SingleRowString
                     End If
                     Count = Count + 1
                 Next
