@@ -150,15 +150,14 @@ Friend Class PageSetup
                 )
             dlgPageSetup.PageSettings.Landscape = blnLandscape
 
-            ' In metric regions the margins are multiplied by 2.54 before going into the settings,
-            ' so a margin of 100 becomes 254 and is then written back to the control at that
-            ' value.
+            ' In metric regions the margins go into the settings unscaled, as no dialog converts
+            ' them here before they are written back to the control.
             If System.Globalization.RegionInfo.CurrentRegion.IsMetric Then
                 dlgPageSetup.PageSettings.Margins = New System.Drawing.Printing.Margins( _
-                    CInt(tx.PageMargins.Left * 2.54) _
-                    , CInt(tx.PageMargins.Right * 2.54) _
-                    , CInt(tx.PageMargins.Top * 2.54) _
-                    , CInt(tx.PageMargins.Bottom * 2.54) _
+                    CInt(tx.PageMargins.Left) _
+                    , CInt(tx.PageMargins.Right) _
+                    , CInt(tx.PageMargins.Top) _
+                    , CInt(tx.PageMargins.Bottom) _
                     )
             Else
                 dlgPageSetup.PageSettings.Margins = New System.Drawing.Printing.Margins( _
