@@ -148,7 +148,8 @@ Friend Class ACTDataBaseTable
             If m_alternateRowFormat Is Nothing Then m_alternateRowFormat = m_rowFormat
 
             'create the table
-            m_txControl.Tables.Add(CInt(IIf(IncludeHeader, 2, 1)), m_columns.Count, m_tableID)
+            Dim recordRow As Integer = CInt(IIf(IncludeHeader, 2, 1))
+            m_txControl.Tables.Add(recordRow, m_columns.Count, m_tableID)
             Dim gCol As GridEXColumn
             'add the headers
             If IncludeHeader Then
@@ -165,9 +166,9 @@ Friend Class ACTDataBaseTable
             'add the record 
             Dim om As ObjectMergeField
             For i As Integer = 1 To m_columns.Count
-                ' The caret goes to the start of row 2, column i, so addField inserts the field in
-                ' that cell.
-                m_txControl.Select(m_txControl.Tables.GetItem(m_tableID).Cells.GetItem(2, i).Start - 1, 0)
+                ' The caret goes to the start of the record row, column i, so addField inserts the
+                ' field in that cell.
+                m_txControl.Select(m_txControl.Tables.GetItem(m_tableID).Cells.GetItem(recordRow, i).Start - 1, 0)
                 gCol = CType(m_columns(i - 1), GridEXColumn)
                 om = CType(gCol.Tag, ObjectMergeField)
                 ' ParentForm must be a frmMain, otherwise the cast throws and the error is only
@@ -176,7 +177,7 @@ Friend Class ACTDataBaseTable
             Next
 
             'set alternative formatting
-            setRowFormat(m_alternateRowFormat, m_txControl.Tables.GetItem(m_tableID).Rows.GetItem(2))
+            setRowFormat(m_alternateRowFormat, m_txControl.Tables.GetItem(m_tableID).Rows.GetItem(recordRow))
 
         Catch ex As Exception
             ' Failures are logged and swallowed; part of the table may already have been built.
