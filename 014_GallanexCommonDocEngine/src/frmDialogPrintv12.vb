@@ -97,6 +97,11 @@ Partial Public Class frmDialogPrintv12
             'Save the activity
             Me.cActivity = Activity
 
+            'load the host framework
+            If Not DocEngine.ACTAPP Is Nothing Then
+                Me.HostFramework = DocEngine.ACTAPP.ActFramework
+            End If
+
             Me.cObjectType = ACTObjectType.Activity
 
             Me.cDocumentSubject = sEmailSubject
@@ -202,6 +207,7 @@ Partial Public Class frmDialogPrintv12
             Me.cDocumentSubject = Me.cDocumentSubject.Replace(">", "")
             Me.cDocumentSubject = Me.cDocumentSubject.Replace("<", "")
             Me.cDocumentSubject = Me.cDocumentSubject.Replace("|", "")
+            Me.cDocumentSubject = Me.cDocumentSubject.Replace("""", "")
 
             ' With an empty subject, an opportunity falls back to its name, while an activity
             ' keeps the text box as it is.
@@ -504,7 +510,7 @@ Partial Public Class frmDialogPrintv12
                 ' Stored as a string and read back with CInt in PopulateTemplateList.
                 DocEngine.Preferences.SetValue("SelectedTemplate.Activity", CStr(ListBoxTemplates.SelectedIndex))
                 For Each iItem As Object In ListBoxContacts.CheckedItems
-                    Gallanex.Common.DocEngine.Document.ActivityPrintFromTemplate(Me.HostFramework, Me.cActivity, Me.GetCurrentContact(CType(iItem, Contact).ID.ToString, False), CStr(Me.ListBoxTemplates.SelectedItem.Row.Item("EmailTemplateLocation")), Me.txtDocumentname.Text.Trim(), False, bAutoExpandTable)
+                    Gallanex.Common.DocEngine.Document.ActivityPrintFromTemplate(Me.HostFramework, Me.cActivity, Me.GetCurrentContact(CType(iItem, ActivityContact).Key.ToString, False), CStr(Me.ListBoxTemplates.SelectedItem.Row.Item("EmailTemplateLocation")), Me.txtDocumentname.Text.Trim(), False, bAutoExpandTable)
                 Next
 
             Else
@@ -525,6 +531,7 @@ Partial Public Class frmDialogPrintv12
                             contact1 = contactList.Item(0)
                         End If
                         Gallanex.Common.DocEngine.Document.OpportunityCreateFromTemplate(Me.HostFramework, Me.cOpportunity, contact1, CStr(Me.ListBoxTemplates.SelectedItem.Row.Item("EmailTemplateLocation")), txtDocumentname.Text, chkCreateHistory.Checked, chkAttach.Checked, cboBefore.SelectedIndex, cboAfter.SelectedIndex, bAutoExpandTable)
+                        Exit For
                     End If
                 Next
                 ' Only the opportunity branch closes the dialog with OK; after printing for an
@@ -894,6 +901,7 @@ Partial Public Class frmDialogPrintv12
         DocEngine.Preferences = tablePref
 
         oOptions.ShowDialog()
+        oOptions.Dispose()
     End Sub
 
 #End Region
