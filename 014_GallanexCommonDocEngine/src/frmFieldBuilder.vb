@@ -10,7 +10,7 @@ Partial Public Class frmFieldBuilder
     ''' Shared, so the path is kept across every instance of this form, not just the current one.
     ''' </summary>
     Private Shared _FileNameandPath As String = String.Empty
-    Private Shared _RTFString As String = String.Empty
+    Private _RTFString As String = String.Empty
     Friend Shared LoadSettings As TXTextControl.LoadSettings = New TXTextControl.LoadSettings
 
     Private HostApplication As Act.UI.ActApplication
@@ -63,6 +63,7 @@ Partial Public Class frmFieldBuilder
         InitializeComponent()
         Me.HostApplication = HostApplication
         Me.HostFramework = HostFramework
+        _RTFString = RTFString
 
         ' The snippet and Test buttons only make sense when expressions are wanted, so all three
         ' are hidden together.
@@ -94,10 +95,10 @@ Partial Public Class frmFieldBuilder
                 TextControl1.Load(FileNameandPath, TXTextControl.StreamType.RichTextFormat)
                 TextControl1.Selection.Start = TextControl1.Text.Length
             End If
-            ' This runs after the file load, and RTFString returns TextControl1.Text, so it loads
-            ' the text the control already holds.
-            If Not RTFString Is Nothing Then
-                TextControl1.Load(RTFString, TXTextControl.StreamType.All)
+            ' This runs after the file load and loads the rich text passed to the constructor,
+            ' when there is any.
+            If Not String.IsNullOrEmpty(_RTFString) Then
+                TextControl1.Load(_RTFString, TXTextControl.StringStreamType.RichTextFormat)
             End If
         End If
     End Sub

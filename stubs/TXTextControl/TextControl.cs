@@ -75,6 +75,15 @@ namespace TXTextControl
             Load(source, streamType, null);
         }
 
+        /// <summary>Loads the document held in the string: rich text, or plain text. Fields, targets and tables end.</summary>
+        public void Load(string content, StringStreamType stringStreamType)
+        {
+            ResetContents();
+            if (stringStreamType == StringStreamType.RichTextFormat) Rtf = content ?? "";
+            else Text = content ?? "";
+            lastText = Text ?? "";
+        }
+
         /// <summary>Loads a document as Load(source, streamType) does; a file's document is read in the format its
         /// content shows among those given (rich text, plain text, the stand-in's own template format), and the file,
         /// its format and its page settings go into the load settings. Other formats are not supported here.</summary>
