@@ -275,7 +275,11 @@ Public Class Document
 
                         ' ConvertToPDF has already logged the failure. Nothing is attached, opened
                         ' or recorded in history.
-                        If sFile Is Nothing Then Exit Sub
+                        If sFile Is Nothing Then
+                            MergeDoc.ProgressBarClose()
+                            MergeDoc.Dispose(True)
+                            Exit Sub
+                        End If
                     End If
                     ' The attachment is linked to every contact, group and company of the
                     ' opportunity, as well as to the opportunity itself. Its display name is the
@@ -585,10 +589,9 @@ Public Class Document
             'Strip invalid charaters in filename 5/9/2011
             NewDocumentName = Gallanex.Common.Utilities.Strings.StripInvalidFileNameChars(NewDocumentName, "")
 
-            ' EndsWith is case-sensitive here. A template ending in ".repx" in lower case goes
-            ' through MergeTemplate instead of the report runner. sFile is still empty when passed
-            ' in.
-            If Template.EndsWith(".REPX") Then
+            ' The extension test ignores case, so ".repx" and ".REPX" both go to the report
+            ' runner. sFile is still empty when passed in.
+            If Template.EndsWith(".REPX", StringComparison.OrdinalIgnoreCase) Then
                 sFile = Reports.Run(HostFramework, HostApplication, Gallanex.Common.Reporting.Data.SecurityRoles.GridView, Reports.RunMode.InternalAutoRun, Template, sFile, NewDocumentName, intBeforeAction, HostTableName, CurrentContact, CurrentCompany, CurrentGroup, CurrentOpportunity, CurrentActivity, EntityManager, Entity)
             Else
                 sFile = MergeDoc.MergeTemplate(Template, IO.Path.GetTempPath, NewDocumentName, sExt, AutoExpandWordTable, PreferencesPrint)
@@ -604,7 +607,11 @@ Public Class Document
 
                         ' The conversion failure is already logged, so the method stops before
                         ' attaching or writing history.
-                        If sFile Is Nothing Then Exit Sub
+                        If sFile Is Nothing Then
+                            MergeDoc.ProgressBarClose()
+                            MergeDoc.Dispose(True)
+                            Exit Sub
+                        End If
                     End If
 
                     Dim oAttachNew As Act.Framework.SupplementalFiles.Attachment = Nothing
@@ -736,8 +743,8 @@ Public Class Document
 
 
                             Case 5 'Fax Document
-                                Dim sFaxPhone As String = CStr(CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True))
-                                Dim sFullName As String = CStr(CurrentContact.Fields("TBL_CONTACT.FULLNAME", True))
+                                Dim sFaxPhone As String = If(CurrentContact Is Nothing, String.Empty, CStr(CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True)))
+                                Dim sFullName As String = If(CurrentContact Is Nothing, String.Empty, CStr(CurrentContact.Fields("TBL_CONTACT.FULLNAME", True)))
                                 If Not (sFaxPhone = "") Then
                                     Try
                                         Dim bError As Boolean = True
@@ -924,13 +931,13 @@ Public Class Document
             'this takes time so default is NO
             MergeDoc.EmptyReturnString = String.Empty
 
-            ' The merged HTML keeps the template's file name in the temp folder. GetTempPath ends
-            ' with a backslash, so plain concatenation builds a valid path.
+            ' The merged HTML is written to the temp folder as the template's file name plus the
+            ' extension. GetTempPath ends with a backslash, so plain concatenation builds a valid path.
             Dim sFileName As String = sTemplate.Substring(sTemplate.LastIndexOf("\") + 1)
             Dim sExt As String = sFileName.Substring(sFileName.LastIndexOf(".")).ToUpper
             'Activity print can only be html
             MergeDoc.MergeTemplate(sTemplate, IO.Path.GetTempPath, sFileName, sExt, AutoExpandWordTable, PreferencesPrint)
-            Dim sBody As String = MergeDoc.GetMessageBodyFromHTML(IO.Path.GetTempPath & sFileName, PreferencesPrint)
+            Dim sBody As String = MergeDoc.GetMessageBodyFromHTML(IO.Path.GetTempPath & sFileName & sExt, PreferencesPrint)
             ' Return receipt is on only when the preference is exactly "TRUE".
             Dim enReceipt As Boolean = IIf(PreferencesPrint.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
             ' CInt throws on a non-numeric preference, and the outer handler logs it. Values
@@ -993,7 +1000,7 @@ Public Class Document
             Dim sExt As String = sFileName.Substring(sFileName.LastIndexOf(".")).ToUpper
             'Activity print can only be html
             MergeDoc.MergeTemplate(sTemplate, IO.Path.GetTempPath, sFileName, sExt, AutoExpandWordTable, PreferencesPrint)
-            Dim sBody As String = MergeDoc.GetMessageBodyFromHTML(IO.Path.GetTempPath & sFileName, PreferencesPrint)
+            Dim sBody As String = MergeDoc.GetMessageBodyFromHTML(IO.Path.GetTempPath & sFileName & sExt, PreferencesPrint)
             Dim enReceipt As Boolean = IIf(PreferencesPrint.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
             Dim iHistoryType As Int16 = CInt(PreferencesPrint.GetValue("CreateHistory.Activity"))
             Dim oAssemblyInfo As Gallanex.Common.DocEngine.AssemblyInfo = New AssemblyInfo()
