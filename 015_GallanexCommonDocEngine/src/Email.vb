@@ -335,13 +335,16 @@ Public Class Email
             End If
 
             ' In this mode every To address gets its own message carrying the same CC and BCC
-            ' lists. The individual results are not checked, so True is returned once the loop
-            ' ends without an exception.
+            ' lists. True is returned only if every individual send succeeds.
             If SeperateEmails Then
                 '---WE DO NOT WANT TO SEND ONE EMAIL, BUT MULTIPLE ONES
+                Dim lAllSent As Boolean = True
                 For Each TO1 As String In toList
-                    SendEmailviaOutLook(TO1.ToString, ccCollection, bccCollection, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
+                    If Not SendEmailviaOutLook(TO1.ToString, ccCollection, bccCollection, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images) Then
+                        lAllSent = False
+                    End If
                 Next
+                Return lAllSent
 
             Else
 
@@ -369,10 +372,9 @@ Public Class Email
                 ByVal HTMLFormat As Boolean, ByVal Images() As String) As Boolean
 
         Try
-            ' The result of the inner call is discarded here as well. Passing Nothing for BCC
+            ' The result of the inner call is returned. Passing Nothing for BCC
             ' means no blind copies.
-            SendEmailviaOutLook(sEmailAddress, ccList, Nothing, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
-            Return True
+            Return SendEmailviaOutLook(sEmailAddress, ccList, Nothing, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Images)
         Catch ex As Exception
             LogError.Write(ex, "SendEmailviaOutLook: BccNothng")
         End Try
@@ -423,7 +425,11 @@ Public Class Email
 
             ' This must come after the image loop, because the loop rewrites sEmailBody and only
             ' the rewritten text reaches the message.
-            oMsg.HTMLBody = sEmailBody
+            If HTMLFormat Then
+                oMsg.HTMLBody = sEmailBody
+            Else
+                oMsg.Body = sEmailBody
+            End If
 
             ' Attachments are split on commas, with a double quote as text qualifier, so a quoted
             ' path may contain commas. Paths that do not exist on disk are skipped without any
@@ -538,7 +544,11 @@ Public Class Email
                 oMsg.BodyFormat = Outlook.OlBodyFormat.olFormatPlain
             End If
 
-            oMsg.HTMLBody = sEmailBody
+            If HTMLFormat Then
+                oMsg.HTMLBody = sEmailBody
+            Else
+                oMsg.Body = sEmailBody
+            End If
 
             For Each itmAttachment As MySection In CStr(sAttachments).SplitDelimitedLine(",", Chr(34))
                 If File.Exists(itmAttachment.Section) Then
@@ -661,7 +671,7 @@ Public Class Email
                                             ByVal sSMTPPassword As String) As Boolean
 
         Try
-            Dim email As New MailMessage()
+            Using email As New MailMessage()
 
             email.Subject = sEmailSubject
             Dim sEmail As String
@@ -683,7 +693,7 @@ Public Class Email
             ' The body is always sent as HTML, whatever it contains.
             email.IsBodyHtml = True
 
-            Dim smtp As New SmtpClient(sSMTPClient)
+            Using smtp As New SmtpClient(sSMTPClient)
 
             'Pass the specific username & password to the server
             Dim orimp As New NetworkCredential(sSMTPUserName, sSMTPPassword)
@@ -693,6 +703,8 @@ Public Class Email
 
             smtp.Send(email)
             Return True
+            End Using
+            End Using
         Catch ex As SmtpException
             ' SMTP failures are shown to the user in a message box, with status code and full
             ' exception text, and are not logged.
