@@ -238,7 +238,9 @@ Partial Public Class MergeDocuments
                             Select Case ContactFieldDescriptor.ACTFieldType
                                 Case Act.Framework.MutableEntities.ACTFieldType.actRTFText
                                     Try
-                                        noteList = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(ContactFieldDescriptor.GetValue(oContact), New System.Windows.Forms.RichTextBox)
+                                        Using rtbConvert As New System.Windows.Forms.RichTextBox
+                                            noteList = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(ContactFieldDescriptor.GetValue(oContact), rtbConvert)
+                                        End Using
                                     Catch ex As Exception
                                         noteList = EmptyReturnString
                                     End Try
