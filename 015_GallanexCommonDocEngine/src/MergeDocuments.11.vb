@@ -219,6 +219,7 @@ Partial Public Class MergeDocuments
                 ' TableIndex holds the column number where the selection starts, and it is
                 ' used as the column for every row written below.
                 Dim TableIndex As Integer = CInt(oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeColumnNumber))
+                Dim RowIndex As Integer = CInt(oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber))
 
                 Dim Count As Integer = 0
                 Dim Singlevalue As String = String.Empty
@@ -332,13 +333,13 @@ Partial Public Class MergeDocuments
                         Singlevalue = exc.Message
                     End Try
                     If Not Count = 0 Then
-                        ' Row Count + 2 assumes the merge field sits in row 2 of its table,
-                        ' under a single header row. The second opportunity (Count = 1) goes
-                        ' to row 3 and the third to row 4. Cells are addressed by absolute
+                        ' Rows are counted from the row that holds the merge field. The
+                        ' second opportunity (Count = 1) goes to the row below it and the
+                        ' third to the row after. Cells are addressed by absolute
                         ' row, so inserted rows need not be filled in order. A missing row
                         ' raises an error that no Catch here handles, and it leaves the
                         ' function.
-                        oWord.Selection.Tables(1).Cell(Count + 2, TableIndex).Range.Text = Singlevalue
+                        oWord.Selection.Tables(1).Cell(RowIndex + Count, TableIndex).Range.Text = Singlevalue
                     End If
 
                     Count += 1
