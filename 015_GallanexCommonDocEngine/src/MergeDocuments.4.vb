@@ -40,6 +40,7 @@ Partial Public Class MergeDocuments
     ''' </summary>
     Public Function MergeTemplateWORD(ByVal TemplatePath As String, ByVal SaveAsFilePath As String, ByVal SaveAsFileName As String, ByVal SaveAsFileExt As String, ByVal AutoExpandWordTable As Boolean, ByVal PreferencesPrint As PreferencesDataSet) As String
         Dim app As Object
+        Dim attachedToRunningWord As Boolean = False
         Dim expandWordTable As Boolean
         Dim currentName As String
         Dim listCustomFields As ArrayList
@@ -83,7 +84,7 @@ Partial Public Class MergeDocuments
 
             Try
                 ' CreateObject starts a new Word instance. Only if that fails does GetObject
-                ' attach to one already running. Either way the instance is quit in Finally.
+                ' attach to one already running. Only a new instance is quit in Finally.
                 app = CreateObject("Word.Application")
             Catch ex As Exception
                 LogError.Write(ex, "CreateObject:Word.Application.Exception")
@@ -92,6 +93,7 @@ Partial Public Class MergeDocuments
             If app Is Nothing Then
                 Try
                     app = GetObject(, "Word.Application")
+                    attachedToRunningWord = app IsNot Nothing
 
                 Catch COMEx As COMException
                     MessageBox.Show("Error getting Word Application: " & COMEx.Message, "GetObject:InteropServices COMException", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, _
@@ -502,10 +504,10 @@ Partial Public Class MergeDocuments
                         objFind = Nothing
                     ElseIf vField.ToString.StartsWith("{\rtf") Then
                         ' RTF results are pasted through the clipboard with Word's default paste,
-                        ' so the formatting is kept. The search wraps with wdContinueList.
+                        ' so the formatting is kept. The search wraps with wdFindContinue.
                         Dim objFind As Object = app.Selection.Find
                         objFind.Text = DocumentVariable.Value
-                        objFind.Wrap = WdContinue.wdContinueList
+                        objFind.Wrap = WdFindWrap.wdFindContinue
                         Do While objFind.Execute = True
                             app.Selection.Select()
                             DocumentVariable.Value = " "
@@ -569,8 +571,8 @@ Partial Public Class MergeDocuments
 
             End Try
 
-            If app IsNot Nothing Then
-                ' Quits whichever instance was used, including one attached with GetObject.
+            If app IsNot Nothing AndAlso Not attachedToRunningWord Then
+                ' Quits only the instance started here, never one attached with GetObject.
                 app.Quit(Nothing)
             End If
             app = Nothing
