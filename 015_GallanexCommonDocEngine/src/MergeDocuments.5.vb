@@ -177,10 +177,9 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
-                ' If the first right bracket comes before the first left bracket, the
-                ' Substring length is negative and throws. The Catch then logs it and the
-                ' whole result becomes String.Empty, not a partly merged string.
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
+                ' The right bracket is searched for only after the first left bracket, so a
+                ' right bracket earlier in the text is skipped.
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
                     ' The length subtracts RightBracket.Length, not LeftBracket.Length, so the
@@ -188,7 +187,7 @@ Partial Public Class MergeDocuments
                     ' are the same length, as with "<<"/">>" (2 each) and
                     ' "&lt;&lt;"/"&gt;&gt;" (8 each). For "<<Name>>" the start is 0 and the
                     ' close is at 6, giving a length of 6 - 0 - 2 = 4, which is "Name".
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     ' Replace fills every copy of this placeholder at once, so a field used
                     ' several times is looked up only once. The loop ends only when no left
