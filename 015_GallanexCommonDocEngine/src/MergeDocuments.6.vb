@@ -96,7 +96,7 @@ Partial Public Class MergeDocuments
 
             ' The row 1 search runs only when row 2 gave none of these columns; a partial
             ' match in row 2 is kept as it is.
-            If col_Cost = -1 And col_Discount = -1 And col_ItemNumberSKU = -1 And col_Name = -1 And col_Position = -1 And col_Price = -1 And col_Quantity = -1 And col_Total = -1 Then
+            If col_Cost = -1 And col_Discount = -1 And col_AdjPrice = -1 And col_ItemNumberSKU = -1 And col_Name = -1 And col_Position = -1 And col_Price = -1 And col_Quantity = -1 And col_Total = -1 Then
 
 
                 'assuming the above approach does not work. We can try one other way: read the tokens from the first row
@@ -187,12 +187,12 @@ Partial Public Class MergeDocuments
                     Try
                         TemplateFormat = Preferences.GetValue("AdjPrice.FormatString")
                         If TemplateFormat = String.Empty Then
-                            Preferences.SetValue("AdjPrice.FormatString", "p")
-                            TemplateFormat = "p"
+                            Preferences.SetValue("AdjPrice.FormatString", "c")
+                            TemplateFormat = "c"
                         End If
                         TextControlTable.Cells.GetItem(p, col_AdjPrice).Text = _OpportunityProduct.DiscountPrice.ToString(TemplateFormat)
                     Catch ex As Exception
-                        TextControlTable.Cells.GetItem(p, col_AdjPrice).Text = _OpportunityProduct.DiscountPrice.ToString("p")
+                        TextControlTable.Cells.GetItem(p, col_AdjPrice).Text = _OpportunityProduct.DiscountPrice.ToString("c")
                     End Try
 
                 End If
@@ -292,7 +292,7 @@ Partial Public Class MergeDocuments
             'this piece of code is baseline definition ACT field, do nothing here
         ElseIf FieldName.IndexOf("[ACTFIELD]TBL_COMPANY.") <> -1 Or FieldName.IndexOf("[ACTFIELD]COMPANY.") <> -1 Or FieldName.IndexOf("[ACTFIELD]CUST_COMPANYTABLE") <> -1 Then
             'this piece of code is baseline definition ACT field, do nothing here
-        ElseIf FieldName.StartsWith("CONTACT.") <> -1 Then
+        ElseIf FieldName.StartsWith("CONTACT.") Then
             ' The part after "]" is the field; without a "]" IndexOf returns -1, so the whole
             ' name is passed.
             retValueObject = Gallanex.Common.Classes.Contacts.GetTableValueforMathFormula(HostFramework, FieldName.Substring(FieldName.IndexOf("]") + 1), CurrentContact, EmptyReturnString)
@@ -338,11 +338,11 @@ Partial Public Class MergeDocuments
                             Case ActDataType.Formatted_Text
                                 Try
                                     retValueObject = RTF.ConvertRTFtoTXT(_FieldDescriptor.GetValue(EntityToMerge), New RichTextBox)
-                                    ' The raw field value is wrapped in double quotes so the
+                                    ' The converted plain text is wrapped in double quotes so the
                                     ' formula reads it as one string literal. If reading or
                                     ' converting the field throws, the field name is returned
                                     ' instead.
-                                    retValueObject = """" + _FieldDescriptor.GetValue(EntityToMerge) + """"
+                                    retValueObject = """" & CStr(retValueObject) & """"
                                 Catch ex As Exception
                                     retValueObject = _TempFieldName
                                 End Try
