@@ -52,11 +52,10 @@ Partial Public Class MergeDocuments
             'Also, these DON'T trigger progress updates
         ElseIf FieldName.IndexOf("[ACTFIELD]OBJ:OPPORTUNITY.") <> -1 Or FieldName.IndexOf("[ACTFIELD]TBL_OPPORTUNITY.") <> -1 Or FieldName.IndexOf("[ACTFIELD]CUST_OPPORTUNITYTABLE") <> -1 Or FieldName.IndexOf("[ACTFIELD]CUST_OPPORTUNITYTABLE") <> -1 Then
             Try
-                ' The offset 26 is the length of both "[ACTFIELD]OBJ:OPPORTUNITY." and
-                ' "[ACTFIELD]TBL_OPPORTUNITY.", so the field part is cut out cleanly only when
-                ' the name starts with one of those, e.g. "[ACTFIELD]OBJ:OPPORTUNITY.NAME"
-                ' gives "NAME".
-                FinalReturnValue = Classes.Opportunities.GetValueMutable(HostFramework, FieldName.Substring(26), CurrentOpportunity, CurrentContact, EmptyReturnString, PreferencesDataSet)
+                ' The field part is cut after the first "." following "]", so it is cut out
+                ' cleanly when the name starts with one of the prefixes, e.g.
+                ' "[ACTFIELD]OBJ:OPPORTUNITY.NAME" gives "NAME".
+                FinalReturnValue = Classes.Opportunities.GetValueMutable(HostFramework, FieldName.Substring(FieldName.IndexOf(".", FieldName.IndexOf("]")) + 1), CurrentOpportunity, CurrentContact, EmptyReturnString, PreferencesDataSet)
             Catch ex As Exception
                 FinalReturnValue = EmptyReturnString
             End Try
@@ -215,9 +214,9 @@ Partial Public Class MergeDocuments
                     Select Case ACTFieldDescriptor.ACTFieldType
                         Case Database.FieldDataType.HTML
                             Try
-                                FinalReturnValue = Classes.RTF.ConvertRTFtoTXT(ACTFieldDescriptor.GetValue(EntityToMerge), New RichTextBox)
-
                                 FinalReturnValue = ACTFieldDescriptor.GetValue(EntityToMerge)
+
+                                FinalReturnValue = Classes.RTF.ConvertRTFtoTXT(FinalReturnValue, New RichTextBox)
                             Catch ex As Exception
                                 FinalReturnValue = EmptyReturnString
                             End Try
