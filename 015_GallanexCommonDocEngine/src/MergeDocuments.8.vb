@@ -161,7 +161,7 @@ Partial Public Class MergeDocuments
                                 ' and prints as 15% in the current culture's percent style.
                                 Dim discount As Decimal = CDec(oFirstProduct.Discount / 100)
                                 FinalFindValue = discount.ToString("p")
-                            ElseIf "P" Then
+                            ElseIf DiscountFormat <> "p" Then
 
                                 Dim discount As Decimal = CDec(CallByName(oFirstProduct, "Discount", CallType.Get))
                                 FinalFindValue = discount.ToString(DiscountFormat)
@@ -186,7 +186,7 @@ Partial Public Class MergeDocuments
                             ' value.
                             DiscountPriceFormat = Preferences.GetValue("AdjPrice.FormatString")
                             If DiscountPriceFormat = String.Empty Then
-                                Preferences.SetValue("AdjtPrice.FormatString", "c")
+                                Preferences.SetValue("AdjPrice.FormatString", "c")
                                 DiscountPriceFormat = "c"
                             End If
 
@@ -333,7 +333,6 @@ Partial Public Class MergeDocuments
 
             'execute find
             If oWord.Selection.Find.Execute = True Then
-                oWord.Selection.Find.Execute()
 
                 ' Despite its name, this value is used below as the column index passed to Cell,
                 ' not as a row.
@@ -358,9 +357,9 @@ Partial Public Class MergeDocuments
                         Case "Name".ToUpper
                             ColItem = CallByName(oProduct, "Name", CallType.Get)
                         Case "Position".ToUpper
-                            ' Positions written here come from zRow, the count of products already
-                            ' processed.
-                            ColItem = zRow.ToString
+                            ' Positions written here are zRow, the count of products already
+                            ' processed, plus one.
+                            ColItem = (zRow + 1).ToString
                         Case "Cost".ToUpper, "PRODUCT_SERVICE.UNITCOST"
                             'Put in default Line Item fields information
                             ColItem = CDec(CallByName(oProduct, "Cost", CallType.Get)).ToString("c")
@@ -397,7 +396,7 @@ Partial Public Class MergeDocuments
                                 If DiscountFormat = "p" Then
                                     Dim discount As Decimal = CDec(oProduct.Discount / 100)
                                     ColItem = discount.ToString("p")
-                                ElseIf "P" Then
+                                ElseIf DiscountFormat <> "p" Then
                                     Dim discount As Decimal = CDec(CallByName(oProduct, "Discount", CallType.Get))
                                     ColItem = discount.ToString(DiscountFormat)
                                 Else
@@ -420,7 +419,7 @@ Partial Public Class MergeDocuments
 
                                 DiscountPriceFormat = Preferences.GetValue("AdjPrice.FormatString")
                                 If DiscountPriceFormat = String.Empty Then
-                                    Preferences.SetValue("AdjtPrice.FormatString", "c")
+                                    Preferences.SetValue("AdjPrice.FormatString", "c")
                                     DiscountPriceFormat = "c"
                                 End If
 
@@ -532,7 +531,7 @@ Partial Public Class MergeDocuments
 
                         If zRow <> 0 Then
                             'If the column contains a bitmap,
-                            Select Case ColItem.GetType.FullName
+                            Select Case If(ColItem Is Nothing, String.Empty, ColItem.GetType.FullName)
                                 Case "System.Drawing.Bitmap"
                                     ' For bitmaps only
 
@@ -557,7 +556,7 @@ Partial Public Class MergeDocuments
                         Else
                             ' For the first product only a bitmap is put into the cell. Its text
                             ' is not written here but returned as FinalFindValue.
-                            Select Case ColItem.GetType.FullName
+                            Select Case If(ColItem Is Nothing, String.Empty, ColItem.GetType.FullName)
                                 Case "System.Drawing.Bitmap"
                                     ' For bitmaps only
 
