@@ -239,6 +239,7 @@ Partial Public Class MergeDocuments
                 ' 16 is the Word WdInformation value wdStartOfRangeColumnNumber, the column
                 ' holding the selection. Every item is written into that same column.
                 Dim ColumnIndex As Integer = CInt(oWord.Selection.Information(16))
+                Dim PlaceholderRow As Integer = CInt(oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber))
                 Dim RowIndex As Integer = 0
                 Dim CellValue As String = String.Empty
 
@@ -354,10 +355,9 @@ Partial Public Class MergeDocuments
                     ' own row.
                     If RowIndex <> 0 Then
                         ' Row numbers count from the top of the selection's first table. Item
-                        ' n (counting from 0) lands in row n + 2, so item 1 goes to row 3 and
-                        ' item 2 to row 4. This lines up with the placeholder only when the
-                        ' placeholder sits in row 2.
-                        oWord.Selection.Tables(1).Cell(RowIndex + 2, ColumnIndex).Range.Text = CellValue
+                        ' n (counting from 0) lands n rows below the placeholder's row, so item
+                        ' 1 goes to the row right under the placeholder.
+                        oWord.Selection.Tables(1).Cell(PlaceholderRow + RowIndex, ColumnIndex).Range.Text = CellValue
                     End If
 
                     RowIndex += 1
