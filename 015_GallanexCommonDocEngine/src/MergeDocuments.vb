@@ -109,20 +109,21 @@ Partial Public Class MergeDocuments
                         ' returning Nothing.
                         Throw New SystemException("Could not merge: No activity attached.")
                     Case 1
-                        ' Goes through the setter so later reads skip the lookup.
-                        CurrentActivity = aList(0)
+                        ' Stored in the field so later reads skip the lookup.
+                        _Activity = aList(0)
                         Return aList(0)
                     Case Else
-                        Dim frm As New frmSelectObject
-                        frm.PopulateActivities(aList)
-                        frm.Label1.Text = "Please select an Activity to merge"
-                        frm.Text = "Select Activity"
-                        ' If the dialog is cancelled, _Activity stays Nothing. Every later read of
-                        ' this property will then prompt again.
-                        If frm.ShowDialog() = DialogResult.OK Then
-                            _Activity = CType(frm.ListBox1.SelectedItem, Act.Framework.Activities.Activity)
-                            Return _Activity
-                        End If
+                        Using frm As New frmSelectObject
+                            frm.PopulateActivities(aList)
+                            frm.Label1.Text = "Please select an Activity to merge"
+                            frm.Text = "Select Activity"
+                            ' If the dialog is cancelled, _Activity stays Nothing. Every later read of
+                            ' this property will then prompt again.
+                            If frm.ShowDialog() = DialogResult.OK Then
+                                _Activity = CType(frm.ListBox1.SelectedItem, Act.Framework.Activities.Activity)
+                                Return _Activity
+                            End If
+                        End Using
                 End Select
             End If
             Return _Activity
@@ -495,6 +496,7 @@ Partial Public Class MergeDocuments
             _AttachedCompany = Nothing
             _AttachedGroup = Nothing
             _Activity = Nothing
+            _Opportunity = Nothing
             _EntityDataRow = Nothing
             If Not _Progress Is Nothing Then
                 _Progress.Close()
