@@ -177,6 +177,7 @@ Public Class Reports
                         _ProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
                         _ProcessStartInfo.UseShellExecute = True
                         _Process = System.Diagnostics.Process.Start(_ProcessStartInfo)
+                        If _Process IsNot Nothing Then _Process.Dispose()
                     Else
                         ' If the designer executable is missing, nothing is started and Nothing is
                         ' returned.
