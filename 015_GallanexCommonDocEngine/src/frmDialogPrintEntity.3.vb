@@ -149,17 +149,17 @@ Partial Public Class frmDialogPrintEntity
             If returnValue <> String.Empty Then
 
                 'create document name
-                Me.txtDocumentname.Text = returnValue.Replace(Me.EntityName & ".", "")
+                returnValue = returnValue.Replace(Me.EntityName & ".", "")
                 ' Only multi-row runs get a row number and the counter label, for example "-2" and
                 ' "Row 2 of 5". A 1-of-1 run or intCurrent 0 gets neither.
                 If Me.intCurrent <> 0 And Not (Me.intCurrent = 1 And Me.intTotal = 1) Then
-                    Me.txtDocumentname.Text &= "-" & Me.intCurrent.ToString()
+                    returnValue &= "-" & Me.intCurrent.ToString()
                     lblCounter.Visible = True
                     lblCounter.Text = "Row " & Me.intCurrent.ToString() & " of " & Me.intTotal.ToString()
                 End If
             Else
 
-                Me.txtDocumentname.Text = "Untitled"
+                returnValue = "Untitled"
             End If
 
 
@@ -287,10 +287,12 @@ Partial Public Class frmDialogPrintEntity
 
         Try
 
-            ' These labels need a current contact and a contact list. Any exception here jumps to
+            ' These labels need a contact list. Any exception here jumps to
             ' the Catch and skips everything below, including the saved preferences.
             btnRepCurrentLookup.Text = "Change Lookup  ( current is " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " contacts )"
-            lblRepCurrentContact.Text = Me.HostApplication.ApplicationState.CurrentContact.FullName & " only"
+            If Not Me.HostApplication.ApplicationState.CurrentContact Is Nothing Then
+                lblRepCurrentContact.Text = Me.HostApplication.ApplicationState.CurrentContact.FullName & " only"
+            End If
             lblRepAllContacts.Text = "All " & Me.HostApplication.ApplicationState.CurrentContactList.Count.ToString("n0") & " " &
                               "contacts."
 
