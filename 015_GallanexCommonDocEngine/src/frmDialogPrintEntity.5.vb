@@ -323,7 +323,7 @@ Partial Public Class frmDialogPrintEntity
             Dim sPath As String = String.Empty
             If Preferences.SharedPreferences = True Then sPath = PreferencesEntity.PreferenceFolderShared Else sPath = Preferences.PreferenceFolderLocal(EntityName)
             'Get a new template file name and create it
-            Dim dForm As New Utilities.frmDataEntryTextBox()
+            Using dForm As New Utilities.frmDataEntryTextBox()
             dForm.label1.Text = "Enter new template name"
             dForm.Text = "Template name"
             dForm.ShowDialog()
@@ -383,17 +383,20 @@ Partial Public Class frmDialogPrintEntity
                             End If
                         End If
                     End If
+                    MergeObject.ProgressBarClose()
+                    MergeObject.Dispose(True)
                 End If
 
                 ' Reload and select the new template by the entered name, ignoring case.
                 PopulateListTemplates()
                 For Each item As DevExpress.XtraEditors.Controls.ImageListBoxItem In lstTemplates.Items
-                    If item.Value.ToString.ToUpper = dForm.TextBox1.Text.ToUpper Then
+                    If item.Value.ToString.ToUpper = (dForm.TextBox1.Text.Trim() & "." & TemplateExtensions).ToUpper Then
                         lstTemplates.SelectedItem = item
                         Exit For
                     End If
                 Next
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "frmColumnSet:AddNewTemplate")
         End Try
