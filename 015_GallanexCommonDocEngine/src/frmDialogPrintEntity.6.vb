@@ -34,7 +34,7 @@ Partial Public Class frmDialogPrintEntity
 
             ' The folder and file name are joined by plain concatenation, so the preference folder
             ' value has to end with a path separator.
-            TemplateNameAndLocation = Preferencefolder & lstTemplates.SelectedItem.value.ToString
+            TemplateNameAndLocation = If(lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".REPX"), HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\ReportsX\", Preferencefolder) & lstTemplates.SelectedItem.value.ToString
 
             ' TPL templates are opened through Act, passing CurrentContact and the custom entity
             ' name. Any other extension opens in Word.
@@ -73,7 +73,7 @@ Partial Public Class frmDialogPrintEntity
                     End If
 
 
-                    TemplateNameAndLocation = Preferencefolder & lstTemplates.SelectedItem.value.ToString
+                    TemplateNameAndLocation = If(lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".REPX"), HostFramework.SupplementalFileManager.Workgroup.Path.ToString & "\Gallanex\ReportsX\", Preferencefolder) & lstTemplates.SelectedItem.value.ToString
 
                     ' If the file is already gone, nothing is deleted and the list is still
                     ' refreshed to drop the stale entry.
@@ -119,10 +119,15 @@ Partial Public Class frmDialogPrintEntity
 
             ' File.Copy without the overwrite flag throws IOException when a template with the new
             ' name already exists.
-            File.Copy(OldName, NewName)
+            Try
+                File.Copy(OldName, NewName)
+            Catch ex As Exception
+                Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnDuplicate_Click")
+            End Try
 
             PopulateListTemplates()
         End If
+        NewTemplater.Dispose()
 
     End Sub
 
@@ -292,6 +297,8 @@ Partial Public Class frmDialogPrintEntity
 
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "LoadListTemplates:DOCS")
+            RemoveHandler lstTemplates.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
+            AddHandler lstTemplates.SelectedIndexChanged, AddressOf ListBox1_SelectedIndexChanged
         End Try
 
 
@@ -335,7 +342,7 @@ Partial Public Class frmDialogPrintEntity
                         uiBtnRemove.Enabled = False
                         uiBtnDuplicate.Enabled = False
                     End If
-                ElseIf lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOC") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOCX") Then
+                ElseIf lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOC") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".DOCX") Or lstTemplates.SelectedItem.value.ToString.ToUpper.EndsWith(".TPL") Then
                     Dim TemplateNameAndLocation As String
                     Dim Preferencefolder As String = String.Empty
 
@@ -421,6 +428,7 @@ Partial Public Class frmDialogPrintEntity
         ' reads PreferencesPrint again.
         Dim objForm As New frmDialogPrintEntityOptions(Me.HostFramework, PreferencesPrint)
         objForm.ShowDialog()
+        objForm.Dispose()
 
         'refresh the list.
         PopulateListTemplates()
@@ -439,6 +447,7 @@ Partial Public Class frmDialogPrintEntity
 
             txtDocumentname.Text = GetDocumentName()
         End If
+        objFormat.Dispose()
 
 
     End Sub
