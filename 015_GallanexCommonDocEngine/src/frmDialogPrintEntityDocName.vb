@@ -129,14 +129,16 @@ Public Class frmDialogPrintEntityDocName
             ' logged.
             Select Case defaultEntity.ToUpper
                 Case "CONTACT"
-                    selectedIndex = 0
-                Case "COMPANY"
                     selectedIndex = 1
+                Case "COMPANY"
+                    selectedIndex = 0
                 Case "GROUP"
                     selectedIndex = 2
                 Case "OPPORTUNITY"
                     selectedIndex = 3
             End Select
+
+            Me.lstTables.SelectedIndex = selectedIndex
 
         Catch ex As System.Exception
             LogError.Write(ex, "PopulateTableList")
