@@ -66,6 +66,7 @@ Public Class frmDialogPrintv12
                     ds = New DataSet
                     ds.ReadXml(sLocation)
                     For Each dr As DataRow In ds.Tables(0).Rows
+                        Try
                         ' Only .ADT and .DOC entries are migrated. The extension check is
                         ' case-insensitive through ToUpper.
                         If Computer.JustExtension(dr.Item("EmailTemplateLocation").ToString.Trim).ToUpper = ".ADT" Or _
@@ -88,7 +89,7 @@ Public Class frmDialogPrintv12
                                     Dim iCount As Integer = 0
                                     While File.Exists(sAfter)
                                         iCount = iCount + 1
-                                        sAfter = DirectCast(Me.Preferences, Preferences_View).PreferenceFolderShared & Computer.JustFileNameNoExt(sAfter) & "-" & iCount.ToString & Computer.JustExtension(dr.Item("EmailTemplateLocation").ToString.Trim).ToUpper
+                                        sAfter = DirectCast(Me.Preferences, Preferences_View).PreferenceFolderShared & Computer.JustFileNameNoExt(dr.Item("EmailTemplateLocation").ToString.Trim) & "-" & iCount.ToString & Computer.JustExtension(dr.Item("EmailTemplateLocation").ToString.Trim).ToUpper
                                     End While
                                     File.Copy(sBefore, sAfter)
                                 End If
@@ -99,15 +100,20 @@ Public Class frmDialogPrintv12
 
                         End If
 
+                        Catch exRow As Exception
+                            ' A missing or locked template is logged and the next one is migrated.
+                            LogError.Write(exRow, "frmDialogPrint:New:Opportunity")
+                        End Try
                     Next
                 Catch exRead As Exception
+                    LogError.Write(exRead, "frmDialogPrint:New:Opportunity")
                 End Try
                 ' RenameFile raises an error if the target already exists, so any older .BAK is
                 ' deleted first.
                 If File.Exists(Computer.JustPath(sLocation) & "\" & Computer.JustFileNameNoExt(sLocation) & ".BAK") Then File.Delete(Computer.JustPath(sLocation) & "\" & Computer.JustFileNameNoExt(sLocation) & ".BAK")
 
-                ' The list is renamed even when reading it failed, so this migration runs once per
-                ' XML file. RenameFile takes a bare file name, not a path.
+                ' The list is renamed even when an entry failed (each failure is logged), so this
+                ' migration runs once per XML file. RenameFile takes a bare file name, not a path.
                 My.Computer.FileSystem.RenameFile(sLocation, Computer.JustFileNameNoExt(sLocation) & ".BAK")
             Else
                 Dim _DirListTemplates As New DirectoryInfo(Me.Preferences.PreferenceFolderShared)
@@ -138,7 +144,7 @@ Public Class frmDialogPrintv12
 
             Me.RefreshControls()
 
-            gDocumentSubject = cDocumentSubject
+            gDocumentSubject = txtDocumentname.Text
             txtDocumentname.Text = ReturnDocumentName()
 
         Catch Ex As Exception
@@ -420,6 +426,7 @@ Public Class frmDialogPrintv12
                                                         cboAfter.SelectedIndex, _
                                                         bExpanded, _
                                                         Me.PreferencesPrint)
+                    Exit For
 
                 Else
 
@@ -433,7 +440,7 @@ Public Class frmDialogPrintv12
                     Document.OpportunityCreateFromTemplate(Me.HostApplication, _
                                                            Me.HostFramework, _
                                                            Me.cOpportunity, _
-                                                           DirectCast(obj, Act.Framework.Contacts.Contact), _
+                                                           ctnContact, _
                                                            Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString(), _
                                                            txtDocumentname.Text, _
                                                            chkCreateHistory.Checked, _
@@ -442,6 +449,7 @@ Public Class frmDialogPrintv12
                                                            cboAfter.SelectedIndex, _
                                                            bExpanded, _
                                                            Me.PreferencesPrint)
+                    Exit For
 
                 End If
             Next
@@ -495,6 +503,7 @@ Public Class frmDialogPrintv12
                     Documents = New MergeDocuments(Me.HostApplication, Me.HostFramework)
                 Else
                     Documents = New MergeDocuments(Me.HostApplication, Me.HostFramework, ctnContacts(0))
+                    cPerson = ctnContacts(0)
 
                 End If
 
@@ -508,7 +517,7 @@ Public Class frmDialogPrintv12
 
                     'Create a template with these items
 
-                    Documents.DocumentCreate(Me.HostApplication, sFileDestination, ctnContacts(0), True, False, "Opportunity", PreferencesPrint)
+                    Documents.DocumentCreate(Me.HostApplication, sFileDestination, cPerson, True, False, "Opportunity", PreferencesPrint)
                 Else
 
                     File.Copy(sTemplate, sFileDestination, True)
