@@ -88,9 +88,9 @@ Partial Public Class GridExFunctions
                 Try
                     ' Fix up formats for old entity stuuff
                     If mGridEx.RootTable.Tag <> "ImpactV4|" Then
-                        mGridEx.RootTable.Tag = "ImpactV4|" ' dont do this again 
 
                         If ACTDatabasesType = Gallanex.Common.Classes.ACTData.ACTTableName.EntityEDIT Then
+                            mGridEx.RootTable.Tag = "ImpactV4|" ' dont do this again 
                             For Each Column As GridEXColumn In mGridEx.RootTable.Columns
                                 ' Each column is reset to bound with default compare, sort
                                 ' indicator and drawing before the descriptor checks, so only
@@ -163,7 +163,7 @@ Partial Public Class GridExFunctions
                                         Case ACTData.ACTTableName.Notes.ToString
                                         Case ACTData.ACTTableName.Histories.ToString
                                         Case ACTData.ACTTableName.Opportunities.ToString
-                                        Case ACTData.ACTTableName.EventsCalendar
+                                        Case ACTData.ACTTableName.EventsCalendar.ToString
                                         ' Removes everything up to and including the first dot.
                                         ' "A.B.C" becomes "B.C".
                                         Case Else
@@ -184,9 +184,9 @@ Partial Public Class GridExFunctions
                                 ' fully replaces the old one. A save failure is ignored, so the
                                 ' grid still shows the converted columns but the file keeps its
                                 ' old form.
-                                Dim fsnew As System.IO.FileStream = New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
-                                mGridEx.SaveLayoutFile(fsnew)
-                                fsnew.Close()
+                                Using fsnew As System.IO.FileStream = New System.IO.FileStream(LayoutFileName, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
+                                    mGridEx.SaveLayoutFile(fsnew)
+                                End Using
                             Catch ex As Exception
                             End Try
                         End If
@@ -438,7 +438,7 @@ Partial Public Class GridExFunctions
                             If fldDesc Is Nothing And col.DataMember.ToUpper = "NOTE Is_Private".ToUpper Then fldDesc = Gallanex.Common.Classes.Notes.GetNoteFieldDescriptorByANY("Private", HostFramework)
                             If fldDesc Is Nothing And col.DataMember.ToUpper = "NOTE Last_Edited_By".ToUpper Then fldDesc = Gallanex.Common.Classes.Notes.GetNoteFieldDescriptorByANY("Edited By", HostFramework)
                             If fldDesc Is Nothing And col.DataMember.ToUpper = "NOTE NOTEID" Then
-                                col.Tag = New Act.Framework.Database.FieldDescriptor("OPPORTUNITY", "OPPORTUNITYID", RecordType.Opportunity, FieldDataType.SmartString)
+                                col.Tag = New Act.Framework.Database.FieldDescriptor("NOTE", "NOTEID", RecordType.Opportunity, FieldDataType.SmartString)
                             Else
                                 If Not fldDesc Is Nothing Then
                                     col.Tag = fldDesc
