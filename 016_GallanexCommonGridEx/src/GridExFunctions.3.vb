@@ -68,7 +68,8 @@ Partial Public Class GridExFunctions
             ' place.
             If mGridEx.RootTable Is Nothing Then Exit Sub
             ' The filter condition is captured before the layout is written and assigned back
-            ' afterwards, so the grid keeps the filter it had before the save.
+            ' afterwards, also when the save fails, so the grid keeps the filter it had before
+            ' the save.
             tempFilter = mGridEx.RootTable.FilterCondition
             ' Any old file is removed first, so the new layout fully replaces it.
             If File.Exists(LayoutName) Then File.Delete(LayoutName)
@@ -78,10 +79,9 @@ Partial Public Class GridExFunctions
                 mGridEx.SaveLayoutFile(myFileStream)
             Finally
                 myFileStream.Close()
+                mGridEx.RootTable.FilterCondition = tempFilter
             End Try
             myFileStream = Nothing
-
-            mGridEx.RootTable.FilterCondition = tempFilter
 
         Catch ex As UnauthorizedAccessException
             ' An access problem is shown to the user. Any other error is only logged, together
