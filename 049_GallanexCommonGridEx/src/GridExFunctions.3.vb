@@ -154,7 +154,8 @@ Partial Public Class GridExFunctions
             Dim fl As Janus.Windows.GridEX.GridEXFilterCondition
 
             ' The filter condition is read before the save and assigned back afterwards, so
-            ' the grid keeps the filter it had when the layout was written.
+            ' the grid keeps the filter it had when the layout was written, also when the save
+            ' fails.
             fl = CType(mGridEx.RootTable.FilterCondition, Janus.Windows.GridEX.GridEXFilterCondition)
 
             ' Any existing file is removed first. If it is locked or read-only, the exception
@@ -167,10 +168,9 @@ Partial Public Class GridExFunctions
                 mGridEx.SaveLayoutFile(ms)
             Finally
                 ms.Close()
+                mGridEx.RootTable.FilterCondition = fl
             End Try
             ms = Nothing
-
-            mGridEx.RootTable.FilterCondition = fl
 
         Catch ex As UnauthorizedAccessException
             LogError.MessageBox(ex, "GridExSaveLayouts")
