@@ -135,8 +135,7 @@ Partial Public Class GridExFunctions
                             GetGroupStyle(tRow.Group, tRow.Group.HeaderCaption & ": " & tRow.GroupCaption, xWorksheet.Range(xcell.Cell, xcell.GetRange(tRow.Table.Groups.Count - (tRow.Group.Index + 1) + ColCount, 1)), False)
                             xcell.CrLf()
                         Case RowType.Record
-                            ' cSet still holds the last column set assigned above. Only its Table
-                            ' is read here.
+                            ' A record has one line per column-set row of its own table.
                             For r = 0 To tRow.Table.ColumnSetRowCount - 1
                                 ' Every record line starts with one indent cell per group, to line
                                 ' up with the headers.
