@@ -121,8 +121,8 @@ Public Class DashboardComponentTLP
     End Sub
 
     Protected Overridable Sub OnDisplay()
-        Me.Footer = "Test"
-        Me.Header = "Calendar: "
+        Me.Footer = String.Empty
+        Me.Header = LayoutToolboxFriendlyName
     End Sub
 
 
