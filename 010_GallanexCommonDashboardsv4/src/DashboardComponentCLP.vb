@@ -120,7 +120,7 @@ Public Class DashboardComponentCLP
     ''' Runs on every Display event and overwrites header and footer.
     ''' </summary>
     Protected Overridable Sub OnDisplay()
-        Me.Footer = "Test"
+        Me.Footer = String.Empty
         Me.Header = "Contacts: "
     End Sub
 
