@@ -124,7 +124,7 @@ Public Class DashboardComponentCVP
     End Sub
 
     Protected Overridable Sub OnDisplay()
-        Me.Footer = "Test"
+        Me.Footer = String.Empty
         Me.Header = "Calendar: "
     End Sub
 
