@@ -262,10 +262,11 @@ Public Class DashboardComponentDIT
                 InitializeDashboard()
 
             Else
-                RemoveHandler frameworkDashboardComponent.Connected, AddressOf Me.OnRefreshData
-                RemoveHandler frameworkDashboardComponent.Display, AddressOf Me.OnDisplay
                 RemoveHandler MyBase.FilterClick, AddressOf Me.mybase_FilterClick
-                usrViewSubGenericDashBoard.Dispose()
+                If Not usrViewSubGenericDashBoard Is Nothing Then
+                    usrViewSubGenericDashBoard.Dispose()
+                    usrViewSubGenericDashBoard = Nothing
+                End If
             End If
 
 
