@@ -279,10 +279,11 @@ Public Class DashboardComponentDITChart
                 InitializeDashboard()
 
             Else
-                RemoveHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
-                RemoveHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
-                Me.usrViewSubGenericDashBoard.Dispose()
+                If Me.usrViewSubGenericDashBoard IsNot Nothing Then
+                    Me.usrViewSubGenericDashBoard.Dispose()
+                    Me.usrViewSubGenericDashBoard = Nothing
+                End If
             End If
         Catch ex As Exception
             LogError.Write(ex, "DashboardComponentDITChart:OnFrameworkDashboardComponentChanged")
