@@ -592,12 +592,13 @@ Imports System.ComponentModel.Design
                         End If
                     Next
                 End If
-                ' Once this is Nothing, RefreshDataSet skips updating the panels.
-                CustomDashboardArray = Nothing
+                ' Emptied, so RefreshDataSet updates no disposed panel and a rebuild adds the new ones.
+                CustomDashboardArray = New ArrayList
 
                 If Not usrViewSubGenericDashBoard Is Nothing Then
                     usrViewSubGenericDashBoard.RemoveAllHandlers()
                     usrViewSubGenericDashBoard.Dispose()
+                    usrViewSubGenericDashBoard = Nothing
                 End If
                 Preferences = Nothing
                 PreferencesEntity = Nothing
@@ -622,8 +623,7 @@ Imports System.ComponentModel.Design
 
         Try
             ' Connected leads to OnRefreshData, which builds and fills the dashboard, and
-            ' Display sets the header and filter button. Exceptions in this method are
-            ' swallowed without logging, unlike in the other handlers.
+            ' Display sets the header and filter button.
             If Not frameworkDashboardComponent Is Nothing Then
 
                 ' Connect the Framework component events ...
@@ -633,6 +633,8 @@ Imports System.ComponentModel.Design
                 ' Display the Framework component ...
                 ' when the Framework application displays the host (this) application
                 AddHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
+                RemoveHandler FilterClick, AddressOf mybase_FilterClick
+                AddHandler FilterClick, AddressOf mybase_FilterClick
 
                 ' InitializeDashboard is also reached from InitializeComponent and
                 ' OnRefreshData. Repeated calls leave built panels alone because of the
@@ -642,17 +644,17 @@ Imports System.ComponentModel.Design
             Else
                 ' Disconnect the Framework component events ...
                 ' if the Framework event's have been handled
-                RemoveHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
-                RemoveHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
                 RemoveHandler FilterClick, AddressOf mybase_FilterClick
 
-
-                usrViewSubGenericDashBoard.Dispose()
+                If Not usrViewSubGenericDashBoard Is Nothing Then
+                    usrViewSubGenericDashBoard.Dispose()
+                    usrViewSubGenericDashBoard = Nothing
+                End If
 
             End If
 
-        Catch
-            ' swallow any exceptions
+        Catch ex As Exception
+            LogError.Write(ex, "DashboardComponent6by6:OnFrameworkDashboardComponentChanged")
         End Try
 
     End Sub
@@ -759,7 +761,9 @@ Imports System.ComponentModel.Design
             ' A table without an entity manager gets an error label and no panels, and
             ' usrViewSubGenericDashBoard stays Nothing.
             If CustomSubEntity.GetEntityManager(HostFramework, EntityName) Is Nothing Then
+                If Me.Controls.ContainsKey("lblEntityNotFound") Then Exit Sub
                 Dim label As New Label
+                label.Name = "lblEntityNotFound"
                 label.Text = "usrViewGeneric:New: Custom table " & EntityName & " was not found."
                 label.Font = New Font("Microsoft Sans Serif", 14)
                 label.ForeColor = Color.DarkRed
