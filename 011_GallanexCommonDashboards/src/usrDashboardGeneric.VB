@@ -440,7 +440,7 @@ Public Class usrDashboardGeneric
             Me.DashboardBaseGallanex.SavePreferences()                                                        'save the preferences linked to the component.
             DesignModeDashboard = DashboardBaseGallanex.DesignModeDashboard(Preferences, Framework.Users.GetUser(Framework.Contacts.GetMyRecord.ID).Role.Name.ToUpper)    'Get Design mode.
             If TableName = "ExternalSQL" Then DesignModeDashboard = Gallanex.Common.Utilities.GallanexEnumorators.DesignModeDashboard.GenerickAdminExternalSQL
-            Dim frmdesigner As New frmDashboardDesigner(Framework, Preferences, TableName, ConnectionString, SQLString, ComponentID, usrDashboard, Nothing, DesignModeDashboard, EntityDashboardMode)
+            Using frmdesigner As New frmDashboardDesigner(Framework, Preferences, TableName, ConnectionString, SQLString, ComponentID, usrDashboard, Nothing, DesignModeDashboard, EntityDashboardMode)
             If frmdesigner.ShowDialog(usrDashboard.FindForm) = DialogResult.OK Then
                 'Save ComboBox ExternalSQL values
                 Me.DashboardBaseGallanex.SQLString = frmdesigner.GetExternalSQLString
@@ -459,6 +459,7 @@ Public Class usrDashboardGeneric
                 End Select
                 Me.DashboardBaseGallanex.RefreshData()
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "DashboardDesign")
         End Try
