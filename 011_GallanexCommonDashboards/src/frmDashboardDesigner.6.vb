@@ -239,7 +239,8 @@ Partial Public Class frmDashboardDesigner
                 If cboDateUseTypes.SelectedIndex = 1 Then
                     ' Key must parse as a Guid. Otherwise the exception ends the loop and the grid
                     ' keeps its old binding.
-                    If HostFramework.Users.GetUser(New Guid(dr("Key").ToString)).Status = Act.Framework.Users.Status.Enabled Then
+                    Dim oUser As Act.Framework.Users.User = HostFramework.Users.GetUser(New Guid(dr("Key").ToString))
+                    If oUser IsNot Nothing AndAlso oUser.Status = Act.Framework.Users.Status.Enabled Then
 
                         AryUsers.Add(Gallanex.Common.GridEx.GridExFunctions.GridExBase(GridEX_AvailUsers, dr, 0, "Column2", Nothing))
                     End If
