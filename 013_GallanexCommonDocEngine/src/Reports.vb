@@ -384,6 +384,7 @@ Public Class Reports
                         OpenProcessInfo.WindowStyle = ProcessWindowStyle.Normal
                         OpenProcessInfo.UseShellExecute = True
                         OpenProcess = System.Diagnostics.Process.Start(OpenProcessInfo)
+                        If OpenProcess IsNot Nothing Then OpenProcess.Dispose()
                     Else
                         System.Windows.Forms.MessageBox.Show("DOCENGINE 1: The report engine is missing." & vbCr & vbCr & System.Windows.Forms.Application.StartupPath & "\Plugins\Gallanex.UI.ReportDesigner.exe" & vbCr & vbCr & "Please reinstall the software.", "impact", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                     End If
