@@ -56,7 +56,7 @@ Partial Public Class frmDialogPrintEntity
     ''' </summary>
     Public ReadOnly Property NeedToAttach() As String
         Get
-            Return CStr(chkCreateHistory.CheckState)
+            Return CStr(chkAttach.CheckState)
         End Get
     End Property
 
