@@ -522,7 +522,7 @@ Partial Class frmDialogPrintEntity
         'uiBtnNew
         '
         Me.uiBtnNew.ImageIndex = 0
-        Me.uiBtnNew.ImageList = Me.ImageList1
+        Me.uiBtnNew.ImageList = Me.imgButtons
         Me.uiBtnNew.ImageLocation = DevExpress.XtraEditors.ImageLocation.MiddleLeft
         Me.uiBtnNew.Location = New System.Drawing.Point(88, 6)
         Me.uiBtnNew.Name = "uiBtnNew"
