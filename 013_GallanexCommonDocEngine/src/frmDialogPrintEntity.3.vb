@@ -76,17 +76,17 @@ Partial Public Class frmDialogPrintEntity
             If strTemplateNameFileNameOnly <> String.Empty Then
                 ' A leading "EntityName." is dropped. For example, with EntityName "Order", the
                 ' template "Order.Quote" becomes "Quote".
-                txtDocumentname.Text = strTemplateNameFileNameOnly.Replace(Me.EntityName & ".", "")
+                strTemplateNameFileNameOnly = strTemplateNameFileNameOnly.Replace(Me.EntityName & ".", "")
                 ' A suffix and counter are added only for batch runs. For example, intCurrent 2
                 ' and intTotal 5 give "Quote-2" and "Row 2 of 5". A single run, where both values
                 ' are 1, or a zero counter leaves the name unchanged.
                 If intCurrent <> 0 And Not (intCurrent = 1 And intTotal = 1) Then
-                    txtDocumentname.Text = txtDocumentname.Text & "-" & intCurrent.ToString
+                    strTemplateNameFileNameOnly = strTemplateNameFileNameOnly & "-" & intCurrent.ToString
                     lblCounter.Visible = True
                     lblCounter.Text = "Row " & intCurrent.ToString & " of " & intTotal.ToString
                 End If
             Else
-                txtDocumentname.Text = "Untitled"
+                strTemplateNameFileNameOnly = "Untitled"
             End If
             If chkDocNameUseField.Checked Then
                 ' The field is matched on display name against the combo value, and the first
