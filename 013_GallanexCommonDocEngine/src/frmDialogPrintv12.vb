@@ -67,6 +67,7 @@ Public Class frmDialogPrintv12
                     Dim ds As New DataSet
                     ds.ReadXml(sTemplatesFile)
                     For Each dr As DataRow In ds.Tables(0).Rows
+                        Try
                         If Computer.JustExtension(dr("EmailTemplateLocation").ToString.Trim).ToUpper = ".ADT" Or
                                 Computer.JustExtension(dr("EmailTemplateLocation").ToString.Trim).ToUpper = ".DOC" Then
 
@@ -84,9 +85,8 @@ Public Class frmDialogPrintv12
                                         ' Finds a free name for a file whose size differs from the
                                         ' one already in the shared folder. The extension is
                                         ' upper-cased. Example: if Quote.doc is taken, it tries
-                                        ' Quote-1.DOC, then Quote-1-2.DOC, because each pass
-                                        ' starts from the previous candidate.
-                                        sNewFile = CType(Preferences, Preferences_View).PreferenceFolderShared & Computer.JustFileNameNoExt(sNewFile) & "-" & i.ToString & Computer.JustExtension(dr("EmailTemplateLocation").ToString.Trim).ToUpper
+                                        ' Quote-1.DOC, then Quote-2.DOC, each from the listed name.
+                                        sNewFile = CType(Preferences, Preferences_View).PreferenceFolderShared & Computer.JustFileNameNoExt(dr("EmailTemplateLocation").ToString.Trim) & "-" & i.ToString & Computer.JustExtension(dr("EmailTemplateLocation").ToString.Trim).ToUpper
                                     Loop
 
                                     'the file exists, but they are diff. So copy it, and rename it.
@@ -98,9 +98,13 @@ Public Class frmDialogPrintv12
                                 System.IO.File.Copy(sOriginalFile, sNewFile)
                             End If
                         End If
+                        Catch exRow As Exception
+                            ' A missing or locked template is logged and the next one is migrated.
+                            LogError.Write(exRow, "frmDialogPrint:New:Opportunity")
+                        End Try
                     Next
                 Catch ex As Exception
-
+                    LogError.Write(ex, "frmDialogPrint:New:Opportunity")
                 End Try
 
 
@@ -110,7 +114,7 @@ Public Class frmDialogPrintv12
                     ' Renaming the XML makes this migration run only once.
                     System.IO.File.Delete(Computer.JustPath(sTemplatesFile) & "\" & Computer.JustFileNameNoExt(sTemplatesFile) & ".BAK")
                 End If
-                ' The inner Try swallows copy errors, so the XML is renamed even when some
+                ' Each failed template is logged and skipped, so the XML is renamed even when some
                 ' templates could not be copied.
                 My.Computer.FileSystem.RenameFile(sTemplatesFile, Computer.JustFileNameNoExt(sTemplatesFile) & ".BAK")
             Else
