@@ -255,6 +255,7 @@ Public Class frmDialogPrintv12
             cDocumentSubject = cDocumentSubject.Replace(">", "")
             cDocumentSubject = cDocumentSubject.Replace("<", "")
             cDocumentSubject = cDocumentSubject.Replace("|", "")
+            cDocumentSubject = cDocumentSubject.Replace("""", "")
 
             If cDocumentSubject <> String.Empty Then
                 Me.txtDocumentname.Text = cDocumentSubject
