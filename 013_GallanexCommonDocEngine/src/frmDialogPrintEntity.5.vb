@@ -35,7 +35,7 @@ Partial Public Class frmDialogPrintEntity
                 TemplateLocation = Preferences.PreferenceFolderLocal(EntityName)
             End If
 
-            Dim dialog As New frmDataEntryTextBox
+            Using dialog As New frmDataEntryTextBox
             dialog.label1.Text = "Enter new template name"
             dialog.Text = "Template name"
             dialog.ShowDialog()
@@ -123,6 +123,7 @@ Partial Public Class frmDialogPrintEntity
                     End If
                 Next
             End If
+            End Using
 
         Catch ex As Exception
             LogError.Write(ex, "frmColumnSet:AddNewTemplate")
@@ -141,7 +142,7 @@ Partial Public Class frmDialogPrintEntity
                 TemplateLocation = Preferences.PreferenceFolderLocal(EntityName)
             End If
 
-            Dim dialog As New frmDataEntryTextBox
+            Using dialog As New frmDataEntryTextBox
             dialog.label1.Text = "Enter new template name"
             dialog.Text = "Template name"
             dialog.ShowDialog()
@@ -158,6 +159,7 @@ Partial Public Class frmDialogPrintEntity
                     End If
                 End If
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "frmColumnSet:AddNewTemplate")
 
@@ -291,7 +293,7 @@ Partial Public Class frmDialogPrintEntity
             TemplateLocation = Preferences.PreferenceFolderLocal(EntityName)
         End If
 
-        Dim dialog As New frmDataEntryTextBox
+        Using dialog As New frmDataEntryTextBox
         dialog.label1.Text = "Enter new template name"
         dialog.Text = "Duplicate Template"
         dialog.ShowDialog()
@@ -305,6 +307,7 @@ Partial Public Class frmDialogPrintEntity
             System.IO.File.Copy(TemplateNameAndPathExisting, TemplateNameAndPath)
             Me.PopulateListTemplates()
         End If
+        End Using
         Catch ex As Exception
             LogError.Write(ex, "uiBtnDuplicate_Click")
         End Try
