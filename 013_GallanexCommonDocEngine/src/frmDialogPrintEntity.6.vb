@@ -22,6 +22,7 @@ Partial Public Class frmDialogPrintEntity
     Private Sub uiBtnOptions_Click(sender As Object, e As EventArgs) Handles uiBtnOptions.Click
         Dim _Frm As New frmDialogPrintEntityOptions(Me.HostFramework, Me.PreferencesPrint)
         _Frm.ShowDialog()
+        _Frm.Dispose()
 
         'update no matter if the user cancels
         PopulateListTemplates()
@@ -36,6 +37,7 @@ Partial Public Class frmDialogPrintEntity
             PreferencesEntity.SetValue("Document.Name.Child.MergCode." + HostTableName.ToString, frmDocNameChildMerg.GetNameChildMergCode)
             Me.txtDocumentname.Text = Me.GetDocumentName
         End If
+        frmDocNameChildMerg.Dispose()
     End Sub
 
     Private Sub ChkUseOlder_CheckedChanged(sender As Object, e As EventArgs)
