@@ -735,6 +735,7 @@ Public Class frmDialogPrintv12
     Private Sub bntOptions_Click(sender As Object, e As EventArgs) Handles bntOptions.Click
         Dim PrintOptions As New frmDialogPrintv12Options(HostFramework, PreferencesPrint)
         PrintOptions.ShowDialog()
+        PrintOptions.Dispose()
     End Sub
     Private Sub uiBtnNew_Click(sender As Object, e As EventArgs) Handles uiBtnNew.Click
         AddTemplate()
