@@ -410,7 +410,7 @@ Partial Public Class frmDialogPrintEntity
             Dim sPath As String = String.Empty
             If Preferences.SharedPreferences = True Then sPath = PreferencesEntity.PreferenceFolderShared Else sPath = Preferences.PreferenceFolderLocal(EntityName)
             'Get a new template file name and create it
-            Dim dForm As New Utilities.frmDataEntryTextBox()
+            Using dForm As New Utilities.frmDataEntryTextBox()
             dForm.label1.Text = "Enter new template name"
             dForm.Text = "Template name"
             dForm.ShowDialog()
@@ -426,6 +426,7 @@ Partial Public Class frmDialogPrintEntity
                     End If
                 End If
             End If
+            End Using
         Catch ex As Exception
             LogError.Write(ex, "frmColumnSet:AddNewTemplate")
         End Try
