@@ -468,7 +468,7 @@ Public Class frmDialogPrintv12
 
         Try
 
-            Dim _Us As New frmDataEntryTextBox
+            Using _Us As New frmDataEntryTextBox
             _Us.label1.Text = "Enter new template name"
             _Us.Text = "Template name"
             _Us.ShowDialog()
@@ -552,6 +552,7 @@ Public Class frmDialogPrintv12
                 Next
 
             End If
+            End Using
 
         Catch Ex As Exception
             LogError.Write(Ex, "AddNewTemplate")
@@ -643,7 +644,7 @@ Public Class frmDialogPrintv12
         Try
             If lstTemplates.SelectedItems.Count <> 0 Then
 
-                Dim frm As New frmDataEntryTextBox
+                Using frm As New frmDataEntryTextBox
                 frm.label1.Text = "Enter new template name"
                 frm.Text = "Duplicate Template"
                 frm.ShowDialog()
@@ -660,6 +661,7 @@ Public Class frmDialogPrintv12
                     LoadListTemplates()
 
                 End If    'PROMPT USER
+                End Using
             End If    ' ITEM SELECTED
 
         Catch Ex As Exception
@@ -859,6 +861,7 @@ Public Class frmDialogPrintv12
 
         Dim frm As New frmDialogPrintv12Options(Me.HostFramework, Me.PreferencesPrint)
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
