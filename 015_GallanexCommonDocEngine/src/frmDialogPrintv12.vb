@@ -654,7 +654,7 @@ Public Class frmDialogPrintv12
                     Dim sFileOrigine As String = Preferences.PreferenceFolderShared + lstTemplates.SelectedItem.value.ToString()
                     ' The copy keeps the source extension. File.Copy does not overwrite, so an
                     ' existing name raises an error, which is logged.
-                    Dim sFileDestination As String = Preferences.PreferenceFolderShared + frm.TextBox1.Text.Trim + "." + Computer.JustExtension(lstTemplates.SelectedItem.value.ToString)
+                    Dim sFileDestination As String = Preferences.PreferenceFolderShared + frm.TextBox1.Text.Trim + Computer.JustExtension(lstTemplates.SelectedItem.value.ToString)
 
                     File.Copy(sFileOrigine, sFileDestination)
 
