@@ -408,13 +408,14 @@ Public Class frmHTMLEditor
         Using reader As New System.IO.StreamReader(fileName)
             str = reader.ReadToEnd()
         End Using
-        ' Only an exact "<body>" tag is stripped; a body tag with attributes, or one at position
-        ' 0, leaves the whole text in place. The "+ 6" skips the six characters of "<body>". For
+        ' Only an exact "<body>" tag is stripped; a body tag with attributes leaves the whole text
+        ' in place. The "+ 6" skips the six characters of "<body>". For
         ' "<html><body>Hi</body></html>", iStart is 6 and iEnd is 14, so Substring(12, 2) gives
-        ' "Hi". A closing "</body>" must follow, or the length is negative and Substring throws.
-        If (str.IndexOf("<body>", StringComparison.OrdinalIgnoreCase) > 0) Then
+        ' "Hi". Without a closing "</body>", the rest of the text is taken.
+        If (str.IndexOf("<body>", StringComparison.OrdinalIgnoreCase) >= 0) Then
             Dim iStart As Integer = str.IndexOf("<body>", StringComparison.OrdinalIgnoreCase)
             Dim iEnd As Integer = str.IndexOf("</body>", StringComparison.OrdinalIgnoreCase)
+            If iEnd < 0 Then iEnd = str.Length
             oEdit.DocumentHTML = str.Substring(iStart + 6, iEnd - iStart - 6)
         Else
             oEdit.DocumentHTML = str
