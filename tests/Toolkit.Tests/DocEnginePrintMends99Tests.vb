@@ -1,0 +1,52 @@
+Imports System.Windows.Forms
+Imports Gallanex.Common.DocEngine
+Imports Xunit
+
+''' <summary>
+''' Issue 99's mends of DocEngine's HTML preview and document-name dialog (the built 013 copies).
+''' </summary>
+Public Class DocEnginePrintMends99Tests
+
+    ''' <summary>The HTML the preview's editor shows (read late bound: the tests do not name the editor's type).</summary>
+    Private Shared Function Shown(ByVal Preview As Form) As String
+        Dim Editor As Object = Preview.Controls.Find("HtmlEditControl1", True).Single()
+        Return CStr(Editor.DocumentHTML)
+    End Function
+
+    ''' <summary>A file that starts with its body tag shows the body (the whole file, tags and all, was shown).</summary>
+    <Fact>
+    Public Sub PreviewOfAFileStartingWithItsBodyShowsTheBody()
+        Using Preview As New frmHTMLPreview("<body>Dear Lee</body>", "Spring order", "lee@example.org")
+            Assert.Equal("Dear Lee", Shown(Preview))
+        End Using
+    End Sub
+
+    ''' <summary>A file without its closing body tag shows the rest of its text (building the preview threw).</summary>
+    <Fact>
+    Public Sub PreviewOfAFileWithoutItsClosingBodyTagShowsTheRest()
+        Using Preview As New frmHTMLPreview("<html><body>Dear Lee", "Spring order", "lee@example.org")
+            Assert.Equal("Dear Lee", Shown(Preview))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The document-name dialog opens on the Contact table with its fields listed (no table was
+    ''' selected and the field list stayed empty).
+    ''' </summary>
+    <Fact>
+    Public Sub DocumentNameDialogOpensOnTheContactFields()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
+        Try
+            Using Dialog As New frmDialogPrintEntityDocName(App.ActFramework, "", Gallanex.Common.Classes.ACTData.ACTTableName.Contacts)
+                Dim Tables As ListBox = CType(Dialog.Controls.Find("lstTables", True).Single(), ListBox)
+                Dim Fields As ListBox = CType(Dialog.Controls.Find("lstFields", True).Single(), ListBox)
+
+                Assert.Equal("Contact", CStr(Tables.SelectedItem))
+                Assert.NotEmpty(Fields.Items)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
+End Class
