@@ -22,7 +22,9 @@ Public Class CustomTableDesigner
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New(ByVal container As IContainer)
         Me.New()
         If container IsNot Nothing Then
-            container.Add(CType(Me, System.ComponentModel.IComponent))
+            Dim holder As New System.ComponentModel.Component
+            AddHandler holder.Disposed, Sub(sender As Object, e As EventArgs) Me.Dispose()
+            container.Add(holder)
         End If
     End Sub
 
