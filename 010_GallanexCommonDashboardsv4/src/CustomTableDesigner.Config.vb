@@ -12,7 +12,7 @@ Partial Public Class CustomTableDesigner
         Try
             Cursor.Current = Cursors.WaitCursor
             Dim Component As Object = Me.Component
-            Dim Dialog As New frmSelectCustomTable(Act.UI.ActApplication.Instance, Component.GetACTFramework, Component.EntityName)
+            Using Dialog As New frmSelectCustomTable(Act.UI.ActApplication.Instance, Component.GetACTFramework, Component.EntityName)
             Dialog.EntityDashboardMode = Component.EntityDashboardMode
             Dialog.ShowToolbar = Component.ShowToolbar
             Dialog.ShowQuery = Component.ShowQuery
@@ -34,6 +34,7 @@ Partial Public Class CustomTableDesigner
             ElseIf TypeOf Component Is DashboardComponent6by6 Then
                 CType(Component, DashboardComponent6by6).SavePreferences()
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show("Error in the dashboard settings: " & vbCr & vbCr & ex.Message, "Dashboard Designer", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
