@@ -300,6 +300,8 @@ Public Class PreferencesDataSet
                     If MessageBox.Show("The file is corrupted: " & FileName & vbCr & vbCr & " Do you want to repair it? ", "Corrupted File", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = DialogResult.Yes Then
                         System.IO.File.Delete(FileName)
                         ForceCreation = True
+                    Else
+                        Exit Sub
                     End If
                 End Try
             Else
