@@ -290,10 +290,10 @@ Public Class Email
                         Dim att As Microsoft.Office.Interop.Outlook.Attachment = newMail.Attachments.Add(image)
 
                         ' Every non-empty path is attached whether or not the body references
-                        ' it, and the src match is case-sensitive. This must stay before
+                        ' it, and the src match ignores case. This must stay before
                         ' HTMLBody is assigned below; later changes to BodyHTML would not
                         ' reach the item.
-                        BodyHTML = BodyHTML.Replace("src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """")
+                        BodyHTML = Replace(BodyHTML, "src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """", 1, -1, CompareMethod.Text)
 
                     End If
                 Next
@@ -792,7 +792,11 @@ Public Class Email
                 newMail.BodyFormat = Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatPlain
             End If
 
-            newMail.HTMLBody = sEmailBody
+            If HTMLFormat Then
+                newMail.HTMLBody = sEmailBody
+            Else
+                newMail.Body = sEmailBody
+            End If
 
             ' Attachment paths are split on commas with the double quote as the quote
             ' character; missing files are skipped without error.
@@ -890,7 +894,7 @@ Public Class Email
 
                             Dim att As Microsoft.Office.Interop.Outlook.Attachment = newMail.Attachments.Add(image)
 
-                            sEmailBody = sEmailBody.Replace("src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """")
+                            sEmailBody = Replace(sEmailBody, "src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """", 1, -1, CompareMethod.Text)
 
                         End If
                     Next
@@ -899,7 +903,11 @@ Public Class Email
                 newMail.BodyFormat = Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatPlain
             End If
 
-            newMail.HTMLBody = sEmailBody
+            If HTMLFormat Then
+                newMail.HTMLBody = sEmailBody
+            Else
+                newMail.Body = sEmailBody
+            End If
             For Each line As MySection In Global.Gallanex.Common.Utilities.Strings.SplitDelimitedLine(sAttachments, ",", Chr(34))
                 If IO.File.Exists(line.Section) Then
                     newMail.Attachments.Add(line.Section)
@@ -996,8 +1004,10 @@ Public Class Email
                                               ByVal sMessageBody As String, ByVal sEmailSubject As String,
                                               ByVal sFromAddress As String, ByVal sSMTPClient As String,
                                               ByVal sSMTPUserName As String, ByVal sSMTPPassword As String, ByVal portNumber As Integer, EnableSSL As Boolean) As Boolean
+        Dim oMessage As Net.Mail.MailMessage = Nothing
+        Dim net As System.Net.Mail.SmtpClient = Nothing
         Try
-            Dim oMessage As New Net.Mail.MailMessage
+            oMessage = New Net.Mail.MailMessage
 
             oMessage.Subject = sEmailSubject
             Dim strEmailAddress As String = CStr(cContact.Fields("TBL_CONTACT.BUSINESS_EMAIL", True))
@@ -1009,7 +1019,7 @@ Public Class Email
             oMessage.Body = sMessageBody
             oMessage.IsBodyHtml = True
 
-            Dim net As New System.Net.Mail.SmtpClient(sSMTPClient)
+            net = New System.Net.Mail.SmtpClient(sSMTPClient)
             net.Credentials = New System.Net.NetworkCredential(sSMTPUserName, sSMTPPassword)
             net.Port = portNumber
             Try
@@ -1026,6 +1036,9 @@ Public Class Email
             MessageBox.Show("FormatException: Check the email addresses..." & ControlChars.NewLine & "  They should all be of the form ""<Name>@<Address>""" & ControlChars.NewLine & "  Use "","" to separate multiple addresses", "Email addresses not formatted correctly.")
         Catch ex As Exception
             LogError.Write(ex, "SendEmailviaSMTP")
+        Finally
+            If oMessage IsNot Nothing Then oMessage.Dispose()
+            If net IsNot Nothing Then net.Dispose()
         End Try
         Return False
     End Function
