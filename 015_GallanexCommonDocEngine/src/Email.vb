@@ -295,10 +295,8 @@ Public Class Email
             ByVal sAttachments As String, ByVal lPreview As Boolean, ByVal HTMLFormat As Boolean) As Boolean
 
         Try
-            ' The inner overload catches its own errors and returns a Boolean. That Boolean is
-            ' discarded here, so True comes back unless the call itself throws.
-            SendEmailviaOutLook(sEmailAddress, ccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Nothing)
-            Return True
+            ' The inner overload catches its own errors and returns a Boolean, which is returned.
+            Return SendEmailviaOutLook(sEmailAddress, ccList, sEmailBody, sEmailSubject, lCreateHistory, lReturnReceipt, lIsPrivate, sAttachments, lPreview, HTMLFormat, Nothing)
         Catch ex As Exception
             LogError.Write(ex, "SendEmailviaOutLook: sEmailAddress")
         End Try
@@ -414,7 +412,7 @@ Public Class Email
                     For Each image As String In Images
                         If image <> Nothing Then
                             Dim att As Outlook.Attachment = oMsg.Attachments.Add(image)
-                            sEmailBody = sEmailBody.Replace("src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """")
+                            sEmailBody = Replace(sEmailBody, "src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """", 1, -1, CompareMethod.Text)
                         End If
 
                     Next
@@ -535,7 +533,7 @@ Public Class Email
                             ' turns src="My%20Images/logo.png" into src="cid:logo.png". Images
                             ' must be attached and the body rewritten before HTMLBody is assigned
                             ' below.
-                            sEmailBody = sEmailBody.Replace("src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """")
+                            sEmailBody = Replace(sEmailBody, "src=""" & Directory.GetParent(image).Name.Replace(" ", "%20") & "/" & Path.GetFileName(image) & """", "src=""cid:" & Path.GetFileName(image) & """", 1, -1, CompareMethod.Text)
                         End If
 
                     Next
