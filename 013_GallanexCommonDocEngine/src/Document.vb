@@ -1008,11 +1008,10 @@ Public Class Document
                                 System.Diagnostics.Process.Start(myStartPrinter)
 
                             Case GallanexEnumorators.DocumentAction.Fax
-                                ' The fax path reads CurrentContact without a null check, so a
-                                ' missing contact ends in the outer handler. An empty fax number
-                                ' skips faxing without a message.
-                                Dim sFaxNumber As String = CStr(CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True))
-                                Dim sContactName As String = CStr(CurrentContact.Fields("TBL_CONTACT.FULLNAME", True))
+                                ' With no current contact there is no fax number. An empty fax
+                                ' number skips faxing without a message.
+                                Dim sFaxNumber As String = If(CurrentContact Is Nothing, String.Empty, CStr(CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True)))
+                                Dim sContactName As String = If(CurrentContact Is Nothing, String.Empty, CStr(CurrentContact.Fields("TBL_CONTACT.FULLNAME", True)))
 
                                 If sFaxNumber <> "" Then
                                     Try
