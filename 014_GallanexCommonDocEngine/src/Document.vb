@@ -380,12 +380,13 @@ Public Class Document
 	''' </summary>
 	Public Shared Sub EntityCreateFromTemplate(ByVal HostFramework As Act.Framework.ActFramework, ByVal EntityDataRow As System.Data.DataRow, ByVal Entity As CustomSubEntityGallanex, ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityParent As CustomSubEntityGallanex, ByVal EntityParentManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityListChild As CustomEntityList(Of CustomSubEntityGallanex), ByVal EntityListChildManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal CurrentContact As Contact, ByVal CurrentCompany As Company, ByVal CurrentGroup As Group, ByVal CurrentOpportunity As Opportunity, ByVal CurrentActivity As Activity, _
 	                                                ByVal Template As String, ByVal NewDocumentName As String, ByVal CreateHistory As Boolean, ByVal Attach As Boolean, ByVal intBeforeAction As Integer, ByVal intAfterAction As Integer, ByVal AutoExpandWordTable As Boolean, ByVal AttachToAll As Boolean, ByVal AttachContacts As Boolean, ByVal AttachGroups As Boolean, ByVal AttachCompanies As Boolean)
+		Dim Mdoc As MergeDocuments = Nothing
 		Try
 			If DocEngine.Preferences Is Nothing Then
 				DocEngine.Preferences = New PreferencesDataSet(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Gallanex Impact V4\" & "\Gallanex.Common.DocEngine\")
 			End If
 
-			Dim Mdoc As New MergeDocuments(HostFramework, EntityDataRow, Entity, EntityManager, EntityParent, EntityParentManager, EntityListChild, EntityListChildManager, CurrentActivity, CurrentOpportunity, CurrentContact, CurrentCompany, CurrentGroup)
+			Mdoc = New MergeDocuments(HostFramework, EntityDataRow, Entity, EntityManager, EntityParent, EntityParentManager, EntityListChild, EntityListChildManager, CurrentActivity, CurrentOpportunity, CurrentContact, CurrentCompany, CurrentGroup)
 			Mdoc.EmptyReturnString = String.Empty
 
 			'Determine the file extension of the template - first
@@ -492,8 +493,8 @@ Public Class Document
 								Info.UseShellExecute = True
 								System.Diagnostics.Process.Start(Info)
 							Case 5
-								Dim sFaxPhoneNumber As String = CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True)
-								Dim sContactName As String = CurrentContact.Fields("TBL_CONTACT.FULLNAME", True)
+								Dim sFaxPhoneNumber As String = If(CurrentContact Is Nothing, String.Empty, CurrentContact.Fields("TBL_CONTACT.FAX_PHONE", True))
+								Dim sContactName As String = If(CurrentContact Is Nothing, String.Empty, CurrentContact.Fields("TBL_CONTACT.FULLNAME", True))
 								If sFaxPhoneNumber <> "" Then
 									'Fax Modem Sender integration
 									Try
@@ -558,6 +559,14 @@ Public Class Document
 			Mdoc.ProgressBarClose()
 			Mdoc.Dispose(True)
 		Catch ex As Exception
+			If Mdoc IsNot Nothing Then
+				Try
+					Mdoc.ProgressBarClose()
+					Mdoc.Dispose(True)
+				Catch exCleanup As Exception
+					LogError.Write(exCleanup, "Document: MergeDocuments cleanup")
+				End Try
+			End If
 			If ex.Message.Length > 29 Then
 				If ex.Message.Substring(0, 30) = "The RPC server is unavailable." Then
 					MessageBox.Show("Word was not responding. Please try again.", "ACT", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -603,8 +612,8 @@ Public Class Document
 			sDisplayFileName = sTemplate.Substring(sTemplate.LastIndexOf("\") + 1)
 			sAppendFileExt = sTemplate.Substring(sTemplate.ToString.LastIndexOf(".")).ToUpper
 
-			Mdoc.MergeTemplate(HostFramework, sTemplate, System.IO.Path.GetTempPath, sDisplayFileName, sAppendFileExt, AutoExpandWordTable)
-			Dim strHTMLMessageBodyContent As String = Mdoc.GetMessageBodyFromHTML(System.IO.Path.GetTempPath & sDisplayFileName)
+			Dim sMergedFile As String = Mdoc.MergeTemplate(HostFramework, sTemplate, System.IO.Path.GetTempPath, sDisplayFileName, sAppendFileExt, AutoExpandWordTable)
+			Dim strHTMLMessageBodyContent As String = Mdoc.GetMessageBodyFromHTML(sMergedFile)
 			' Only the exact string "TRUE" requests a read receipt.
 			Dim lRequestReadReceipt As Boolean = IIf(DocEngine.Preferences.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
 			' Converted implicitly to Int16, so a non-numeric preference throws and is logged by
@@ -654,8 +663,8 @@ Public Class Document
 			sDisplayFileName = sTemplate.Substring(sTemplate.LastIndexOf("\") + 1)
 			sAppendFileExt = sTemplate.Substring(sTemplate.ToString.LastIndexOf(".")).ToUpper
 
-			Mdoc.MergeTemplate(HostFramework, sTemplate, System.IO.Path.GetTempPath, sDisplayFileName, sAppendFileExt, AutoExpandWordTable)
-			Dim strHTMLMessageBodyContent As String = Mdoc.GetMessageBodyFromHTML(System.IO.Path.GetTempPath & sDisplayFileName)
+			Dim sMergedFile As String = Mdoc.MergeTemplate(HostFramework, sTemplate, System.IO.Path.GetTempPath, sDisplayFileName, sAppendFileExt, AutoExpandWordTable)
+			Dim strHTMLMessageBodyContent As String = Mdoc.GetMessageBodyFromHTML(sMergedFile)
 			Dim lRequestReadReceipt As Boolean = IIf(DocEngine.Preferences.GetValue("ReturnReceipt.Activity") = "TRUE", True, False)
 			Dim iCreateHistory As Int16 = DocEngine.Preferences.GetValue("CreateHistory.Activity")
 
