@@ -469,9 +469,10 @@ Public Class Document
 
     End Sub
     Public Shared Sub EntityCreateFromTemplate(ByVal HostApplication As Act.UI.ActApplication, ByVal HostFramework As Act.Framework.ActFramework, ByVal HostTableName As ACTData.ACTTableName, ByVal EntityDataRow As DataRow, ByVal Entity As CustomSubEntityGallanex, ByVal EntityManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityParent As CustomSubEntityGallanex, ByVal EntityParentManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal EntityListChild As Act.Framework.CustomEntities.CustomEntityList(Of CustomSubEntityGallanex), ByVal EntityListChildManager As Act.Framework.CustomEntities.CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal CurrentContact As Act.Framework.Contacts.Contact, ByVal CurrentCompany As Act.Framework.Companies.Company, ByVal CurrentGroup As Act.Framework.Groups.Group, ByVal CurrentOpportunity As Act.Framework.Opportunities.Opportunity, ByVal CurrentActivity As Act.Framework.Activities.Activity, ByVal Template As String, ByVal NewDocumentName As String, ByVal CreateHistory As Boolean, ByVal Attach As Boolean, ByVal intBeforeAction As Integer, ByVal intAfterAction As Integer, ByVal AutoExpandWordTable As Boolean, ByVal AttachToAll As Boolean, ByVal AttachContacts As Boolean, ByVal AttachGroups As Boolean, ByVal AttachCompanies As Boolean, ByVal AttachOpportnities As Boolean, ByVal PreferencesPrint As PreferencesDataSet, ByVal lPreview As Boolean)
+        Dim MergeDoc As Gallanex.Common.DocEngine.MergeDocuments = Nothing
         Try
 
-            Dim MergeDoc As Gallanex.Common.DocEngine.MergeDocuments = New Gallanex.Common.DocEngine.MergeDocuments(HostApplication, HostFramework, HostTableName, EntityDataRow, Entity, EntityManager, EntityParent, EntityParentManager, EntityListChild, EntityListChildManager, CurrentActivity, CurrentOpportunity, CurrentContact, CurrentCompany, CurrentGroup, PreferencesPrint)
+            MergeDoc = New Gallanex.Common.DocEngine.MergeDocuments(HostApplication, HostFramework, HostTableName, EntityDataRow, Entity, EntityManager, EntityParent, EntityParentManager, EntityListChild, EntityListChildManager, CurrentActivity, CurrentOpportunity, CurrentContact, CurrentCompany, CurrentGroup, PreferencesPrint)
             'this takes time so default is NO
             MergeDoc.EmptyReturnString = String.Empty
 
@@ -815,6 +816,14 @@ Public Class Document
             MergeDoc.ProgressBarClose()
             MergeDoc.Dispose(True)
         Catch ex As Exception
+            If MergeDoc IsNot Nothing Then
+                Try
+                    MergeDoc.ProgressBarClose()
+                    MergeDoc.Dispose(True)
+                Catch exCleanup As Exception
+                    Gallanex.Common.Utilities.LogError.Write(exCleanup, "Document: MergeDocuments cleanup")
+                End Try
+            End If
 
             ' Same 30-character guard as the opportunity path. Messages shorter than 30
             ' characters, or with any other prefix, are logged instead of shown.
