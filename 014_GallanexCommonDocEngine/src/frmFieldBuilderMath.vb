@@ -466,10 +466,11 @@ Public Class frmFieldBuilderMath
     Private Sub RefreshList()
         Try
             If Me.GridEXToolbar.SelectedItems.Count <> 0 Then
-                ' Entityname is overwritten with the selected row's display name. AddField builds
-                ' the custom table prefix from it, and the parameterless PopulateCustomFields
-                ' reads it too.
-                Entityname = Me.GridEXToolbar.SelectedItems(0).GetRow.DataRow("ViewName")
+                ' Entityname is overwritten with the selected row's view key, less the "CUSTOM-"
+                ' prefix. AddField builds the custom table prefix from it, and the parameterless
+                ' PopulateCustomFields reads it too.
+                Entityname = Me.GridEXToolbar.SelectedItems(0).GetRow.DataRow("ViewKey").ToString
+                If Entityname.StartsWith("CUSTOM-") Then Entityname = Entityname.Substring(7)
                 Me.PopulateFieldList()
             End If
         Catch ex As Exception
@@ -614,7 +615,7 @@ Public Class frmFieldBuilderMath
 
     Private Sub TextControl1_TextFieldChanged(ByVal sender As Object, ByVal e As TextFieldEventArgs) Handles TextControl1.TextFieldChanged
         Try
-            If e.TextField.Text.IndexOf(">") = -1 Or e.TextField.Text.IndexOf("[") = -1 Then
+            If e.TextField.Text.IndexOf("]") = -1 Or e.TextField.Text.IndexOf("[") = -1 Then
                 Dim field As TXTextControl.TextField = e.TextField
 
                 If Not field Is Nothing Then
@@ -812,8 +813,8 @@ Public Class frmFieldBuilderMath
                     Case ACTTableName.Custom
                         Dim oField As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Me.lstFields.SelectedItem
                         ' Entityname here is whatever RefreshList last copied from the grid's
-                        ' ViewName column, which is the display text. For example, "Projects" with
-                        ' alias "NAME" gives "CUST_Projects.NAME".
+                        ' ViewKey column, less the "CUSTOM-" prefix, which is the entity name. For
+                        ' example, "Projects" with alias "NAME" gives "CUST_Projects.NAME".
                         Dim sField As String = IIf(oField.Alias = Nothing, oField.Name, "CUST_" + Me.Entityname + "." + oField.Alias)
                         If oField.ACTFieldType = 10 Or oField.ACTFieldType = 12 Or oField.ACTFieldType = 11 Or oField.ACTFieldType = 13 Then
                             InsertFieldDate(sField, sField)
@@ -867,7 +868,7 @@ Public Class frmFieldBuilderMath
             Dim oRecord As Object
             oRecord = oCompilerDynamicVB.CompileAndRunCode(Me.TextControl1.Text, Me.FindForm)
 
-            MsgBox("Function returned: " + oRecord)
+            MsgBox("Function returned: " & oRecord)
 
         Catch ex As Exception
             LogError.Write(ex, "uiBtnTest_Click")
