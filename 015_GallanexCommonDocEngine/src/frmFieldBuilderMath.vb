@@ -482,7 +482,9 @@ Public Class frmFieldBuilderMath
                                 Dim sPictureNameAndPath As String = HostFramework.SupplementalFileManager.Workgroup.Path.ToString + "\Gallanex\Toolkit\" + CustomDescriptor.Name + ".jpg"
                                 If System.IO.File.Exists(sPictureNameAndPath) Then
                                     Using stream As New FileStream(sPictureNameAndPath, FileMode.Open)
-                                        e.Row.Cells("icon").Image = System.Drawing.Image.FromStream(stream)
+                                        Using src As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                                            e.Row.Cells("icon").Image = New Bitmap(src)
+                                        End Using
                                     End Using
                                 End If
 
@@ -622,9 +624,9 @@ Public Class frmFieldBuilderMath
         ' when you change the name in the textfield property window or when you delete the text in the text filed, we can kill it (there's no turning back at this point
         Dim tf As TXTextControl.TextField
         Try
-            ' A field is kept only while its text contains both ">" and "[". If either character
+            ' A field is kept only while its text contains both "[" and "]". If either character
             ' is missing, the field is removed from TextFields.
-            If e.TextField.Text.IndexOf(">") = -1 Or e.TextField.Text.IndexOf("[") = -1 Then
+            If e.TextField.Text.IndexOf("]") = -1 Or e.TextField.Text.IndexOf("[") = -1 Then
                 tf = e.TextField
                 If Not tf Is Nothing Then TextControl1.TextFields.Remove(tf)
             End If
@@ -780,11 +782,11 @@ Public Class frmFieldBuilderMath
                         ' Catch at the end logs it. A field with alias X becomes "TBL_CONTACT.X".
                         Dim sFieldName As String = IIf(fd.Alias() = Nothing, fd.Name, "TBL_CONTACT." + fd.Alias)
 
-                        ' These four types go through InsertFieldDate and are wrapped in
+                        ' These two date types go through InsertFieldDate and are wrapped in
                         ' Date.Parse. Every other type is inserted as a bare bracketed name. The
                         ' same list is repeated in each case below.
-                        If fd.ACTFieldType = FieldDataType.Decimal Or fd.ACTFieldType = FieldDataType.File Or _
-                            fd.ACTFieldType = FieldDataType.ShortDate Or fd.ACTFieldType = FieldDataType.Currency Then
+                        If fd.ACTFieldType = FieldDataType.DateTime Or _
+                            fd.ACTFieldType = FieldDataType.ShortDate Then
                             InsertFieldDate(sFieldName, sFieldName)
                         Else
 
@@ -796,8 +798,8 @@ Public Class frmFieldBuilderMath
                         Dim fd As CompanyFieldDescriptor = lstFields.SelectedItem
                         Dim sFieldName As String = IIf(fd.Alias() = Nothing, fd.Name, "TBL_COMPANY." + fd.Alias)
 
-                        If fd.ACTFieldType = FieldDataType.Decimal Or fd.ACTFieldType = FieldDataType.File Or _
-                            fd.ACTFieldType = FieldDataType.ShortDate Or fd.ACTFieldType = FieldDataType.Currency Then
+                        If fd.ACTFieldType = FieldDataType.DateTime Or _
+                            fd.ACTFieldType = FieldDataType.ShortDate Then
                             InsertFieldDate(sFieldName, sFieldName)
                         Else
                             InsertField(sFieldName, sFieldName)
@@ -807,8 +809,8 @@ Public Class frmFieldBuilderMath
                     Case 4
                         Dim fd As GroupFieldDescriptor = lstFields.SelectedItem
                         Dim sFieldName As String = IIf(fd.Alias() = Nothing, fd.Name, "TBL_GROUP." + fd.Alias)
-                        If fd.ACTFieldType = FieldDataType.Decimal Or fd.ACTFieldType = FieldDataType.File Or _
-                            fd.ACTFieldType = FieldDataType.ShortDate Or fd.ACTFieldType = FieldDataType.Currency Then
+                        If fd.ACTFieldType = FieldDataType.DateTime Or _
+                            fd.ACTFieldType = FieldDataType.ShortDate Then
                             InsertFieldDate(sFieldName, sFieldName)
                         Else
                             InsertField(sFieldName, sFieldName)
@@ -821,8 +823,8 @@ Public Class frmFieldBuilderMath
                         ' Entityname is the ViewName of the selected grid row, so an entity shown
                         ' as Orders with alias TOTAL gives "CUST_Orders.TOTAL".
                         Dim sFieldName As String = IIf(fd.Alias() = Nothing, fd.Name, "CUST_" + Entityname + "." + fd.Alias)
-                        If fd.ACTFieldType = FieldDataType.Decimal Or fd.ACTFieldType = FieldDataType.File Or _
-                            fd.ACTFieldType = FieldDataType.ShortDate Or fd.ACTFieldType = FieldDataType.Currency Then
+                        If fd.ACTFieldType = FieldDataType.DateTime Or _
+                            fd.ACTFieldType = FieldDataType.ShortDate Then
                             InsertFieldDate(sFieldName, sFieldName)
                         Else
                             InsertField(sFieldName, sFieldName)
@@ -888,11 +890,16 @@ Public Class frmFieldBuilderMath
             ' The message is shown before the line is selected. If the line number falls outside
             ' the editor's Lines collection, only the selection is lost: the exception lands in
             ' the empty Catch after the user has already seen the errors.
-            Me.TextControl1.Selection.Start = Me.TextControl1.Lines.Item(comptester.CompilerErrors(0).Line - 19).Start - 1
-            Me.TextControl1.Selection.Length = Me.TextControl1.Lines(comptester.CompilerErrors(0).Line - 19).Length
-            Me.TextControl1.Focus()
-        Catch ex As Exception
+            Try
+                Me.TextControl1.Selection.Start = Me.TextControl1.Lines.Item(comptester.CompilerErrors(0).Line - 19).Start - 1
+                Me.TextControl1.Selection.Length = Me.TextControl1.Lines(comptester.CompilerErrors(0).Line - 19).Length
+                Me.TextControl1.Focus()
+            Catch ex As Exception
 
+            End Try
+        Catch ex As Exception
+            LogError.Write(ex, "uiBtnTest_Click")
+            MessageBox.Show(ex.Message, "Compiler", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
