@@ -152,6 +152,7 @@ Public Class usrViewReports
         End Try
 
 
+        Dim frm As Gallanex.Common.Utilities.frmProgressBar = Nothing
         Try
             ' Remembered so the selection survives rebinding; see the fallback below.
             Dim previousGridRow As Int32 = GridExReports.Row
@@ -198,7 +199,7 @@ Public Class usrViewReports
             ' Only the top folder is scanned; reports in subfolders are not listed.
             fileEntries = di.GetFiles("*.repx")
 
-            Dim frm As New Gallanex.Common.Utilities.frmProgressBar
+            frm = New Gallanex.Common.Utilities.frmProgressBar
             frm.Text = "Refreshing reports."
             If generateTemplateReports Then
                 frm.ProgressBar1.Maximum = fileEntries.Length
@@ -286,6 +287,8 @@ Public Class usrViewReports
             If generateTemplateReports Then frm.Close()
         Catch ex As Exception
             LogError.Write(ex, "RefreshReportsGrid")
+        Finally
+            If frm IsNot Nothing Then frm.Dispose()
         End Try
     End Sub
 
