@@ -382,6 +382,7 @@ Partial Public Class MergeDocuments
                             ElseIf (PerferenceFormat = "P") Then
                                 replaceValue = selectedOli.Discount.ToString(PerferenceFormat)
                             Else
+                                replaceValue = selectedOli.Discount.ToString(PerferenceFormat)
                             End If
 
                         Catch ex As Exception
@@ -394,7 +395,7 @@ Partial Public Class MergeDocuments
                             Dim PerferenceFormat As String
                             PerferenceFormat = Preferences.GetValue("AdjPrice.FormatString")
                             If PerferenceFormat = String.Empty Then
-                                Preferences.SetValue("AdjtPrice.FormatString", "c")
+                                Preferences.SetValue("AdjPrice.FormatString", "c")
                                 PerferenceFormat = "c"
                             End If
 
