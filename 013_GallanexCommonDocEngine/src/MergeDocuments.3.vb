@@ -66,7 +66,7 @@ Partial Public Class MergeDocuments
       Case ".HTM", ".HTML" : iEncoding = WordFileFormat.wdFormatHTML
       Case ".WPA" : iEncoding = WordFileFormat.wdFormatDocument
       Case ".TPL" : iEncoding = WordFileFormat.wdFormatDocument
-      Case ".TXT" : iEncoding = WordFileFormat.wdFormatHTML
+      Case ".TXT" : iEncoding = WordFileFormat.wdFormatText
       Case ".DOC" : iEncoding = WordFileFormat.wdFormatDocument
       Case ".DOCX" : iEncoding = WordFileFormat.wdFormatDocumentDefault
       Case ".RTF" : iEncoding = WordFileFormat.wdFormatRTF
@@ -200,6 +200,7 @@ Partial Public Class MergeDocuments
                 Catch ex1 As ExceptionCustom.ACTFieldNotFound
                   oVariable.Value = ""
                 Catch ex As Exception
+                  LogError.Write(ex, "MergeTemplateWORD")
                   oVariable.Value = ""
                 End Try
               ElseIf oVariable.Name.IndexOf("[ACTFIELD]OBJ:CHILD_LINEITEM:") <> -1 Then
@@ -476,7 +477,7 @@ Partial Public Class MergeDocuments
                       oFind.MatchWildcards = False
                       oFind.MatchSoundsLike = False
                       oFind.MatchAllWordForms = False
-                      oFind.Wrap = Microsoft.Office.Interop.Word.WdContinue.wdContinueList
+                      oFind.Wrap = Microsoft.Office.Interop.Word.WdFindWrap.wdFindContinue
                       While oFind.Execute = True
                         oWord.Selection.Select()
                         System.Windows.Forms.Clipboard.SetImage(oRetValue)
@@ -490,6 +491,7 @@ Partial Public Class MergeDocuments
                 Catch ex1 As ExceptionCustom.ACTFieldNotFound
                   oVariable.Value = ""
                 Catch ex As Exception
+                  LogError.Write(ex, "MergeTemplateWORD")
                   oVariable.Value = ""
                 End Try
               End If
@@ -532,7 +534,7 @@ Partial Public Class MergeDocuments
                   oFind.MatchWildcards = False
                   oFind.MatchSoundsLike = False
                   oFind.MatchAllWordForms = False
-                  oFind.Wrap = Microsoft.Office.Interop.Word.WdContinue.wdContinueList
+                  oFind.Wrap = Microsoft.Office.Interop.Word.WdFindWrap.wdFindContinue
                   While oFind.Execute = True
                     oWord.Selection.Select()
                     System.Windows.Forms.Clipboard.SetImage(oRetValue)
@@ -544,7 +546,7 @@ Partial Public Class MergeDocuments
                   If oRetValue.ToString.StartsWith("{\rtf") Then
                     Dim oFind = oWord.Selection.Find
                     oFind.Text = oVariable1.Value
-                    oFind.Wrap = Microsoft.Office.Interop.Word.WdContinue.wdContinueList
+                    oFind.Wrap = Microsoft.Office.Interop.Word.WdFindWrap.wdFindContinue
                     While oFind.Execute = True
                       oWord.Selection.Select()
                       oVariable1.Value = " "
@@ -559,6 +561,7 @@ Partial Public Class MergeDocuments
             Catch ex1 As ExceptionCustom.ACTFieldNotFound
               oVariable1.Value = ""
             Catch ex As Exception
+              LogError.Write(ex, "MergeTemplateWORD")
               oVariable1.Value = ""
             End Try
           Next
@@ -597,7 +600,7 @@ Partial Public Class MergeDocuments
       End If
 
       'Saving document to SaveAs file name
-      oWord.ActiveDocument.SaveAs2(FileName:=lTemplateSaveAsName, FileFormat:=If(SaveAsFileExt = ".PDF" OrElse SaveAsFileExt = ".DOCX" OrElse SaveAsFileExt = ".DOC" OrElse SaveAsFileExt = ".RTF", CInt(iEncoding), 10))
+      oWord.ActiveDocument.SaveAs2(FileName:=lTemplateSaveAsName, FileFormat:=If(SaveAsFileExt = ".PDF" OrElse SaveAsFileExt = ".DOCX" OrElse SaveAsFileExt = ".DOC" OrElse SaveAsFileExt = ".RTF" OrElse SaveAsFileExt = ".TXT", CInt(iEncoding), 10))
 
       If SaveRTF Then
         If Not lTemplateSaveAsName.ToUpper.EndsWith(".RTF") Then
