@@ -64,7 +64,7 @@ Partial Public Class MergeDocuments
         ElseIf SaveAsFileExt = ".TPL" Then
             saveFormat = MergeDocuments.WordFileFormat.wdFormatDocument
         ElseIf SaveAsFileExt = ".TXT" Then
-            saveFormat = MergeDocuments.WordFileFormat.wdFormatHTML
+            saveFormat = MergeDocuments.WordFileFormat.wdFormatText
         ElseIf SaveAsFileExt = ".DOC" Then
             saveFormat = MergeDocuments.WordFileFormat.wdFormatDocument
         ElseIf SaveAsFileExt = ".DOCX" Then
@@ -444,6 +444,7 @@ Partial Public Class MergeDocuments
                             Catch ex As ACTFieldNotFound
                                 DocumentVariable.Value = ""
                             Catch ex As Exception
+                                LogError.Write(ex, "MergeTemplateWORD")
                                 DocumentVariable.Value = ""
                             End Try
                         End If
@@ -523,6 +524,7 @@ Partial Public Class MergeDocuments
                 Catch ex As ACTFieldNotFound
                     DocumentVariable.Value = ""
                 Catch ex As Exception
+                    LogError.Write(ex, "MergeTemplateWORD")
                     DocumentVariable.Value = ""
                 End Try
             Next
