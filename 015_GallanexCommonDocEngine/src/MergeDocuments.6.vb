@@ -506,9 +506,7 @@ Partial Public Class MergeDocuments
             ' Empty strings from any branch end as EmptyReturnString.
             If retValueObject.ToString() = String.Empty Then retValueObject = EmptyReturnString
         End If
-        If TypeOf retValueObject Is Object Then
-            If retValueObject Is Nothing Then retValueObject = EmptyReturnString
-        End If
+        If retValueObject Is Nothing Then retValueObject = EmptyReturnString
 
         Return retValueObject
 
