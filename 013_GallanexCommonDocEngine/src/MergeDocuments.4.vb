@@ -121,8 +121,8 @@ Partial Public Class MergeDocuments
 
         Try
             ' Each pass takes the leftmost placeholder and replaces every occurrence of it at
-            ' once. The loop ends when no left bracket remains, or when no right bracket appears
-            ' anywhere in the text; in that case the rest stays unmerged.
+            ' once. The loop ends when no left bracket remains, or when no right bracket follows
+            ' it; in that case the rest stays unmerged.
             While RawTextString.IndexOf(LeftBracket) <> -1
 
 
@@ -131,11 +131,11 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
 
-                    Dim strFieldName As String = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, intRBrackPosition - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
 
                     Dim varFieldName As Object
 
@@ -199,15 +199,15 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
 
                     ' The column lookup uses the name with &nbsp; turned into spaces.
                     ' strFieldNameFull keeps the entity so that Replace still matches the
                     ' placeholder as it is written in the HTML.
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length).Replace("&nbsp;", " ")
-                    Dim strFieldNameFull As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length).Replace("&nbsp;", " ")
+                    Dim strFieldNameFull As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
 
                     ' A DataColumnCollection name lookup falls back to a case-insensitive match
                     ' when no exact-case column exists. A placeholder with no matching column is
@@ -262,16 +262,15 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
 
                     ' The length subtracts RightBracket.Length, so both brackets must be the same
                     ' length. For "<<Name>>" the brackets sit at 0 and 6, giving Substring(2, 6 -
-                    ' 0 - 2) = "Name". If a right bracket comes before the first left bracket, the
-                    ' length goes negative, Substring throws, and the outer handler returns
-                    ' String.Empty.
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    ' 0 - 2) = "Name". The right bracket is searched for after the left one, so a
+                    ' right bracket earlier in the text is skipped.
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
 
                     Dim strfieldValue As String = MergeACTField(strFieldName, strFieldName, Me.Entity, PreferencesPrint)
 
@@ -312,10 +311,10 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
                     ' As in the contact overload, a failing lookup merges as EmptyReturnString
                     ' instead of emptying the whole result.
                     Try
@@ -349,10 +348,10 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
                     ' CONTACTID and CONTACT.CONTACTID, in any letter case, are answered from
                     ' cContact.ID directly instead of going through the table lookup.
                     If strFieldName.ToUpper = "CONTACT.CONTACTID" Or
@@ -409,10 +408,10 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
                     ' No per-field catch here: a lookup exception aborts the merge, is logged, and
                     ' the method returns String.Empty.
                     RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, Gallanex.Common.Classes.Companies.GetTableValue(HostFramework, strFieldName, cCompany, String.Empty))
@@ -448,10 +447,10 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
                     ' As with companies, one failing group lookup empties the whole result.
                     RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, Gallanex.Common.Classes.Groups.GetTableValue(HostFramework, strFieldName, cGroup, String.Empty))
 
@@ -486,10 +485,10 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
                     ' As with companies, one failing opportunity lookup empties the whole result.
                     RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, Gallanex.Common.Classes.Opportunities.GetTableValue(HostFramework, strFieldName, cOpportunity, String.Empty))
 
@@ -543,11 +542,11 @@ Partial Public Class MergeDocuments
 
 
                 intLBrackPosition = RawTextString.IndexOf(LeftBracket)
-                intRBrackPosition = RawTextString.IndexOf(RightBracket)
+                intRBrackPosition = RawTextString.IndexOf(RightBracket, intLBrackPosition + LeftBracket.Length)
 
                 If intLBrackPosition <> -1 And intRBrackPosition <> -1 Then
 
-                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - intLBrackPosition - RightBracket.Length)
+                    Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
 
                     Dim strFieldValueRaw As String = String.Empty
                     Dim cfd As CustomEntityFieldDescriptor = Nothing
