@@ -92,18 +92,18 @@ Partial Public Class MergeDocuments
         Try
             Dim l, r As Integer
 
-            ' Each pass takes the first left and the first right bracket. Replace then removes
+            ' Each pass takes the first left bracket and the right bracket after it. Replace then removes
             ' every copy of that placeholder at once, so a field that repeats is looked up
             ' only once. A left bracket with no right bracket ends the loop and leaves the
             ' rest of the text as it is.
             While RawTextString.IndexOf(LeftBracket) <> -1
                 l = -1 : r = -1
                 l = RawTextString.IndexOf(LeftBracket)
-                r = RawTextString.IndexOf(RightBracket)
+                r = RawTextString.IndexOf(RightBracket, l + LeftBracket.Length)
                 If (l <> -1 And r <> -1) Then
                     ' For example, "Dear <<Title>>" gives l=5 and r=12, so the length is
                     ' 12-5-2=5 and the field is "Title".
-                    Dim strACTField As String = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
+                    Dim strACTField As String = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, r - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
                     RawTextString = RawTextString.Replace(LeftBracket & strACTField & RightBracket, MergeACTFieldforMathFormula(strACTField, Entity))
                 Else
                     Exit While
@@ -151,9 +151,9 @@ Partial Public Class MergeDocuments
             While RawTextString.IndexOf(LeftBracket) <> -1
                 l = -1 : r = -1
                 l = RawTextString.IndexOf(LeftBracket)
-                r = RawTextString.IndexOf(RightBracket)
+                r = RawTextString.IndexOf(RightBracket, l + LeftBracket.Length)
                 If (l <> -1 And r <> -1) Then
-                    Dim strACTField As String = RawTextString.Substring(l + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - l - RightBracket.Length)
+                    Dim strACTField As String = RawTextString.Substring(l + LeftBracket.Length, r - l - RightBracket.Length)
                     RawTextString = RawTextString.Replace(LeftBracket & strACTField & RightBracket, Contacts.GetTableValue(HostFramework, strACTField, CurrentContact, ""))
                 Else
                     Exit While
@@ -176,9 +176,9 @@ Partial Public Class MergeDocuments
             While RawTextString.IndexOf(LeftBracket) <> -1
                 bracketLeftPosition = -1 : bracketRightPosition = -1
                 bracketLeftPosition = RawTextString.IndexOf(LeftBracket)
-                bracketRightPosition = RawTextString.IndexOf(RightBracket)
+                bracketRightPosition = RawTextString.IndexOf(RightBracket, bracketLeftPosition + LeftBracket.Length)
                 If (bracketLeftPosition <> -1 And bracketRightPosition <> -1) Then
-                    Dim strACTField As String = RawTextString.Substring(bracketLeftPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - bracketLeftPosition - RightBracket.Length)
+                    Dim strACTField As String = RawTextString.Substring(bracketLeftPosition + LeftBracket.Length, bracketRightPosition - bracketLeftPosition - RightBracket.Length)
                     Dim strNewValue As String = String.Empty
 
                     Dim fieldDescriptor As CustomEntityFieldDescriptor = Nothing
