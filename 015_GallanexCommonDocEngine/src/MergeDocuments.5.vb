@@ -127,10 +127,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
+                    FieldName = RawTextString.Substring(RawTextString.IndexOf(LeftBracket) + LeftBracket.Length, FieldNameEnd - RawTextString.IndexOf(LeftBracket) - LeftBracket.Length)
                     ' Unlike the other loops, this length subtracts LeftBracket.Length, so the
                     ' brackets may differ in length here.
                     RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, MergeACTFieldforMathFormula(FieldName, Entity, PreferencesPrint))
@@ -232,10 +232,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     ' Only the contact lookup receives the preferences. The company, group and
                     ' opportunity overloads below pass none to their GetTableValue.
@@ -278,10 +278,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, Gallanex.Common.Classes.Companies.GetTableValue(Me.HostFramework, FieldName, cCompany, ""))
 
@@ -322,10 +322,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, Gallanex.Common.Classes.Groups.GetTableValue(Me.HostFramework, FieldName, cGroup, ""))
 
@@ -367,10 +367,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, Gallanex.Common.Classes.Opportunities.GetTableValue(Me.HostFramework, FieldName, cOpportunity, ""))
 
@@ -417,10 +417,10 @@ Partial Public Class MergeDocuments
                 Dim FieldName As String
 
                 FieldNameStart = RawTextString.IndexOf(LeftBracket)
-                FieldNameEnd = RawTextString.IndexOf(RightBracket)
+                FieldNameEnd = RawTextString.IndexOf(RightBracket, FieldNameStart + LeftBracket.Length)
                 If FieldNameStart <> -1 And FieldNameEnd <> -1 Then
 
-                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - FieldNameStart - RightBracket.Length)
+                    FieldName = RawTextString.Substring(FieldNameStart + LeftBracket.Length, FieldNameEnd - FieldNameStart - RightBracket.Length)
 
                     Dim FieldValue As String = String.Empty
 
