@@ -272,7 +272,7 @@ Partial Public Class MergeDocuments
                     ' right bracket earlier in the text is skipped.
                     Dim strFieldName As String = RawTextString.Substring(intLBrackPosition + LeftBracket.Length, intRBrackPosition - intLBrackPosition - RightBracket.Length)
 
-                    Dim strfieldValue As String = MergeACTField(strFieldName, strFieldName, Me.Entity, PreferencesPrint)
+                    Dim strfieldValue As String = MergeACTField(strFieldName, strFieldName, cSubItem, PreferencesPrint)
 
 
                     RawTextString = RawTextString.Replace(LeftBracket & strFieldName & RightBracket, strfieldValue)
