@@ -192,7 +192,7 @@ Partial Public Class MergeDocuments
                     ' Replace fills every copy of this placeholder at once, so a field used
                     ' several times is looked up only once. The loop ends only when no left
                     ' bracket is left in the text.
-                    RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, MergeACTField(FieldName, FieldName, Entity, PreferencesPrint))
+                    RawTextString = RawTextString.Replace(LeftBracket & FieldName & RightBracket, MergeACTField(FieldName, FieldName, cSubItem, PreferencesPrint))
 
                 Else
 
