@@ -242,6 +242,7 @@ Partial Public Class MergeDocuments
         ' Every item's value goes into this column of the first table around the selection, so
         ' the placeholder must sit inside a table cell.
         Dim oCursorLocation As Integer = oWord.Selection.Information(16) 'Word.WdInformation.wdStartOfRangeColumnNumber
+        Dim oFieldRow As Integer = oWord.Selection.Information(13) 'Word.WdInformation.wdStartOfRangeRowNumber
 
         Dim iRow As Integer = 0
         For Each oRecord As Act.Framework.Opportunities.OpportunityProduct In ReturnObject
@@ -402,23 +403,23 @@ Partial Public Class MergeDocuments
           If oCheck Is Nothing Then oCheck = EmptyReturnString
           ' The first item's text is not written into the table, because the returned value
           ' replaces the placeholder itself. Only an image for the first item is pasted here.
-          ' Later items are written into row iRow + 2, which fixes the placeholder row at table
-          ' row 2. Example: the third item (iRow 2) goes to row 4.
+          ' Later items are written iRow rows below the placeholder's row. Example: with the
+          ' placeholder in row 2, the third item (iRow 2) goes to row 4.
           If iRow <> 0 Then
             Select Case oCheck.GetType.FullName
               Case "System.Drawing.Bitmap"
-                oWord.Selection.Tables(1).Cell(iRow + 2, oCursorLocation).Range.Select()
+                oWord.Selection.Tables(1).Cell(oFieldRow + iRow, oCursorLocation).Range.Select()
                 ' Pasting goes through the system clipboard and replaces whatever it held. The
                 ' cell range is selected first so that the paste lands in that cell.
                 System.Windows.Forms.Clipboard.SetImage(oCheck)
                 oWord.Selection.Paste()
               Case Else '"System.String"
-                oWord.Selection.Tables(1).Cell(iRow + 2, oCursorLocation).Range.Text = oCheck
+                oWord.Selection.Tables(1).Cell(oFieldRow + iRow, oCursorLocation).Range.Text = oCheck
             End Select
           Else
             Select Case oCheck.GetType.FullName
               Case "System.Drawing.Bitmap"
-                oWord.Selection.Tables(1).Cell(iRow + 2, oCursorLocation).Range.Select()
+                oWord.Selection.Tables(1).Cell(oFieldRow + iRow, oCursorLocation).Range.Select()
                 System.Windows.Forms.Clipboard.SetImage(oCheck)
                 oWord.Selection.Paste()
               Case Else '"System.String"
