@@ -214,6 +214,7 @@ Partial Public Class MergeDocuments
                 oWord.Selection.Find.Execute()
                 'We now have the row with the control field in it. Any values above this will be the field headings
                 Dim currentColumn As Integer = oWord.Selection.Information(Word.WdInformation.wdStartOfRangeColumnNumber)
+                Dim fieldRow As Integer = oWord.Selection.Information(Word.WdInformation.wdStartOfRangeRowNumber)
                 Dim currentRow As Integer = 0
                 Dim thisRowValue As String = String.Empty
                 'if autoexpand is enabled then insert a row for each further child in this list.
@@ -346,10 +347,10 @@ Partial Public Class MergeDocuments
                     End Try
                     'here we have the second row to be added to the table
                     If Not currentRow = 0 Then
-                        ' Row 1 is taken as the heading row and row 2 as the field's own row, so
-                        ' further contacts start at row 3. For example, the third contact
+                        ' Rows count from the field's own row, so further contacts go to the rows
+                        ' below it. For example, with the field in row 2 the third contact
                         ' (currentRow 2) goes to row 4 of the first table in the selection.
-                        oWord.Selection.Tables(1).Cell(currentRow + 2, currentColumn).Range.Text = thisRowValue
+                        oWord.Selection.Tables(1).Cell(fieldRow + currentRow, currentColumn).Range.Text = thisRowValue
                     End If
 
                     ' The counter goes up for every contact, including the first, so the row index
