@@ -225,6 +225,7 @@ Partial Public Class MergeDocuments
                 ' selection must sit inside a table, since Tables(1) later means the table holding
                 ' it.
                 TableCount = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeColumnNumber)
+                Dim FieldRow As Integer = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber)
                 Dim Count As Integer = 0
                 Dim RowText As String = String.Empty
                 For Each NotesDataRow As Note In NoteList
@@ -374,11 +375,11 @@ Partial Public Class MergeDocuments
                     ' The first note (Count 0) is skipped here because its value is the returned
                     ' ReplacementText, which replaces the field in place.
                     If Not Count = 0 Then
-                        ' Rows are written at Count + 2, so the second note (Count 1) goes to row
-                        ' 3 and the third to row 4. The field's own row is therefore taken as row
-                        ' 2. This line sits outside the per-row Try, so a missing row or cell
+                        ' Rows are written Count rows below the field's own row, so the second
+                        ' note (Count 1) goes to the row just below it and the third to the next.
+                        ' This line sits outside the per-row Try, so a missing row or cell
                         ' fails the whole call.
-                        oWord.Selection.Tables(1).Cell(Count + 2, TableCount).Range.Text = RowText
+                        oWord.Selection.Tables(1).Cell(FieldRow + Count, TableCount).Range.Text = RowText
                     End If
                     Count += 1
                 Next
