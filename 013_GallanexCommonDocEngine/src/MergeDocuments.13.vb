@@ -228,6 +228,7 @@ Partial Public Class MergeDocuments
         ' This is the column index used for every cell written below, so the located field is
         ' expected to sit inside a table.
         Dim x As Integer = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeColumnNumber)
+        Dim fieldRow As Integer = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber)
         Dim wRow As Integer = 0
         Dim Value As String = String.Empty
         ' The first record is never written to a cell here, because its text is the return value.
@@ -379,11 +380,11 @@ Partial Public Class MergeDocuments
           End Try
 
           If wRow <> 0 Then
-            ' Row numbers count from the top of the first table in the selection, not from the
-            ' field's row. The record at wRow 1 goes to row 3 and wRow 2 to row 4, in column x. A
+            ' Row numbers count from the field's row in the first table in the selection. The
+            ' record at wRow 1 goes to the row below the field and wRow 2 to the next, in column x. A
             ' missing row or a column that is out of range throws outside the per-record Try, so
             ' the outer handler rethrows it.
-            oWord.Selection.Tables(1).Cell(wRow + 2, x).Range.Text = Value
+            oWord.Selection.Tables(1).Cell(fieldRow + wRow, x).Range.Text = Value
           End If
 
           wRow = wRow + 1
