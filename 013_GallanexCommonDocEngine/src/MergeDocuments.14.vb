@@ -323,6 +323,7 @@ End Enum
                 ' Despite its name, iColumnCount is used as a column index. Every activity's
                 ' value goes into this same column.
                 Dim iColumnCount As Integer = oWord.Selection.Information(16)
+                Dim iFieldRow As Integer = oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber)
                 Dim iRowCounter As Integer = 0
                 Dim StringValue As String = String.Empty
                 'Loop through each ACtivity on the list
@@ -482,10 +483,10 @@ End Enum
                     End Try
 
                     If Not iRowCounter = 0 Then
-                        ' The row index is iRowCounter + 2, so the second activity
-                        ' (iRowCounter 1) goes to row 3 and the third to row 4. Without
+                        ' Rows count from the field's own row, so the second activity
+                        ' (iRowCounter 1) goes to the row below it and the third to the next. Without
                         ' AutoExpandWordTable, those rows must already exist in the table.
-                        oWord.Selection.Tables(1).Cell(iRowCounter + 2, iColumnCount).Range.Text = StringValue
+                        oWord.Selection.Tables(1).Cell(iFieldRow + iRowCounter, iColumnCount).Range.Text = StringValue
                     Else
                         sMergedValue = StringValue
                     End If
