@@ -291,6 +291,7 @@ Partial Public Class MergeDocuments
 				' Read once after the find. Every cell written below uses this column, so the
 				' selection must stay inside the table.
 				iOppColumn = oWord.Selection.Information(16)
+				Dim iOppRow As Integer = oWord.Selection.Information(13)
 
 				'// Loop thru the Products and set the field values
 				Dim idx As Integer = 0
@@ -454,10 +455,10 @@ Partial Public Class MergeDocuments
 					End Select
 
 					' Product 0 is skipped because its value is the return value. Product idx goes
-					' to row idx + 2, so the placeholder cell is taken to be in row 2.
+					' idx rows below the placeholder's row.
 					If Not idx = 0 Then
 						'// Set the value in the Word Table
-						oWord.Selection.Tables(1).Cell(idx + 2, iOppColumn).Range.Text = TargetValue
+						oWord.Selection.Tables(1).Cell(iOppRow + idx, iOppColumn).Range.Text = TargetValue
 					End If
 					idx = idx + 1
 				Next
