@@ -337,6 +337,7 @@ Partial Public Class MergeDocuments
                 ' Despite its name, this value is used below as the column index passed to Cell,
                 ' not as a row.
                 Dim oRow As Integer = oWord.Selection.Information(16)
+                Dim oFieldRow As Integer = oWord.Selection.Information(13)
                 Dim zRow As Integer = 0
                 For Each oProduct As Act.Framework.Opportunities.OpportunityProduct In colProducts
                     ' Look to see if parameter 'AutoExpandWordTable' is true.
@@ -537,7 +538,7 @@ Partial Public Class MergeDocuments
 
                                     'If the item is a bitmap, select the table cell.
                                     oWord. _
-                                    Selection.Tables(1).Cell(zRow + 2, oRow).Range.Select()
+                                    Selection.Tables(1).Cell(oFieldRow + zRow, oRow).Range.Select()
 
                                     'Put the contents of the bitmap to the Clipboard.
                                     System.Windows.Forms.Clipboard.SetImage(CType(ColItem, Image))
@@ -549,7 +550,7 @@ Partial Public Class MergeDocuments
                                     ' Late-bound assignment replaces the cell's whole content with
                                     ' the value's text.
                                     oWord. _
-                                    Selection.Tables(1).Cell(zRow + 2, oRow).Range. _
+                                    Selection.Tables(1).Cell(oFieldRow + zRow, oRow).Range. _
                                     Text = ColItem
 
                             End Select
@@ -562,7 +563,7 @@ Partial Public Class MergeDocuments
 
                                     'If the item is a bitmap, select the table cell.
                                     oWord. _
-                                    Selection.Tables(1).Cell(zRow + 2, oRow).Range.Select()
+                                    Selection.Tables(1).Cell(oFieldRow + zRow, oRow).Range.Select()
 
                                     'Put the contents of the bitmap to the Clipboard.
                                     System.Windows.Forms.Clipboard.SetImage(CType(ColItem, Image))
