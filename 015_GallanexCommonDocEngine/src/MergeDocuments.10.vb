@@ -14,7 +14,7 @@ Partial Public Class MergeDocuments
     ''' Returns the first contact's value, formatted by the field's type, for the merge field
     ''' itself. When a matching Word field is found, it also writes each later contact's value into
     ''' the table column that holds the field. For example, with three contacts the first is
-    ''' returned and the second and third go into table rows 3 and 4.
+    ''' returned and the second and third go into the two table rows below the field.
     ''' </summary>
     Private Function MergeWordVariableChildContactList(ByVal oWord As Object, _
                                                 ByVal FieldName As String, _
@@ -209,6 +209,7 @@ Partial Public Class MergeDocuments
                 ' This records the column where the selected field starts. Every later contact's
                 ' value is written to this same column.
                 Dim columnCount As Integer = CInt(oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeColumnNumber))
+                Dim fieldRow As Integer = CInt(oWord.Selection.Information(Microsoft.Office.Interop.Word.WdInformation.wdStartOfRangeRowNumber))
 
                 Dim offset As Integer = 0
 
@@ -336,10 +337,10 @@ Partial Public Class MergeDocuments
 
                     If offset <> 0 Then
                         ' Tables(1) is the first table in the current selection. The row is offset
-                        ' + 2, so the second contact (offset 1) goes to row 3 and the third to row
-                        ' 4. This places contacts from the second onward in rows 3 and up. Setting
+                        ' rows below the field's row, so the second contact (offset 1) goes to the
+                        ' row just below the field and the third to the next. Setting
                         ' Range.Text replaces the whole content of the cell.
-                        oWord.Selection.Tables(1).Cell(offset + 2, columnCount).Range.Text = noteList
+                        oWord.Selection.Tables(1).Cell(fieldRow + offset, columnCount).Range.Text = noteList
                     End If
 
                     offset += 1
