@@ -112,6 +112,7 @@ Partial Public Class MergeDocuments
             ' logged.
             If ex.Message.StartsWith("Could not merge:", StringComparison.Ordinal) Then
                 MessageBox.Show(ex.Message, "Template error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                Return String.Empty
             Else
                 LogError.Write(ex, "MergeTemplateACT")
                 Return String.Empty
