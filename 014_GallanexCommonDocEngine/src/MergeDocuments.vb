@@ -180,18 +180,19 @@ Partial Public Class MergeDocuments
                     ' lookup.
                     Return (activities.Item(0))
                 Else
-                    Dim frmActivity As New frmSelectObject
+                    Using frmActivity As New frmSelectObject
 
-                    frmActivity.PopulateActivities(activities)
-                    frmActivity.Label1.Text = "Please select an Activity to merge"
-                    frmActivity.Text = "Select Activity"
+                        frmActivity.PopulateActivities(activities)
+                        frmActivity.Label1.Text = "Please select an Activity to merge"
+                        frmActivity.Text = "Select Activity"
 
-                    ' Only a confirmed choice is stored. If the dialog is cancelled, Nothing is
-                    ' returned and the next read shows the dialog again.
-                    If frmActivity.ShowDialog() = DialogResult.OK Then
-                        _Activity = CType(frmActivity.ListBox1.SelectedItem, Act.Framework.Activities.Activity)
-                        Return _Activity
-                    End If
+                        ' Only a confirmed choice is stored. If the dialog is cancelled, Nothing is
+                        ' returned and the next read shows the dialog again.
+                        If frmActivity.ShowDialog() = DialogResult.OK Then
+                            _Activity = CType(frmActivity.ListBox1.SelectedItem, Act.Framework.Activities.Activity)
+                            Return _Activity
+                        End If
+                    End Using
                 End If
             End If
             Return _Activity
@@ -425,8 +426,8 @@ Partial Public Class MergeDocuments
                 End If
                 ' The private field is tested because the CurrentCompany property throws instead
                 ' of returning Nothing. The contact's own company is used when the activity links
-                ' none.
-                If Me._CurrentCompany Is Nothing Then
+                ' none; with no contact, the company stays Nothing.
+                If Me._CurrentCompany Is Nothing AndAlso Me._CurrentContact IsNot Nothing Then
                     Me.CurrentCompany = Gallanex.Common.Classes.Companies.GetCompanyByGuid(Me.HostFramework, Me.CurrentContact.CompanyID)
                 End If
             End If
@@ -549,6 +550,7 @@ Partial Public Class MergeDocuments
             Me._CurrentGroup = Nothing
             Me._CurrentCompany = Nothing
             Me._CurrentOpportunity = Nothing
+            Me._Opportunity = Nothing
             Me._AttachedContact = Nothing
             Me._AttachedCompany = Nothing
             Me._AttachedGroup = Nothing
