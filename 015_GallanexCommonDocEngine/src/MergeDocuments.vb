@@ -370,9 +370,9 @@ Partial Public Class MergeDocuments
                         CurrentOpportunity = Activity.GetOpportunities(0)
                     End If
                 End If
-                ' If no company is linked to the activity, the contact's own company is used. This
-                ' needs a non-null Contact, otherwise the outer catch logs the exception.
-                If _CurrentCompany Is Nothing Then
+                ' If no company is linked to the activity, the contact's own company is used. With
+                ' no contact, the company stays Nothing.
+                If _CurrentCompany Is Nothing AndAlso CurrentContact IsNot Nothing Then
                     CurrentCompany = Classes.Companies.GetCompanyByGuid(HostFramework, CurrentContact.CompanyID)
                 End If
             End If
