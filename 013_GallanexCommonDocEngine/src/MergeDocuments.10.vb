@@ -239,9 +239,13 @@ Partial Public Class MergeDocuments
                             Select Case oCF.ACTFieldType
                                 Case FieldDataType.RTF
                                     Try
-                                        thisRowValue = RTF.ConvertRTFtoTXT(CStr(oCF.GetValue(Child)), New RichTextBox)
+                                        Using RtfBox As New RichTextBox
+                                            thisRowValue = RTF.ConvertRTFtoTXT(CStr(oCF.GetValue(Child)), RtfBox)
+                                        End Using
                                         If thisRowValue.ToUpper.StartsWith("{\RTF1") = True Then
-                                            thisRowValue = RTF.ConvertRTFtoTXT(thisRowValue, New RichTextBox)
+                                            Using RtfBox As New RichTextBox
+                                                thisRowValue = RTF.ConvertRTFtoTXT(thisRowValue, RtfBox)
+                                            End Using
                                         ElseIf thisRowValue.ToUpper.StartsWith("<SPAN ") = True Then
                                             thisRowValue = RTF.ConvertHtmlToPlainText(thisRowValue)
                                         ElseIf thisRowValue.ToUpper.StartsWith("<!DOCTYPE ") = True Then
