@@ -265,11 +265,15 @@ Partial Public Class MergeDocuments
 
                         Case FieldDataType.RTF
                            Try
-                              MergeText = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(OpportunityFieldDescriptor.GetValue(opp), New RichTextBox)
+                              Using RtfBox As New RichTextBox
+                                  MergeText = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(OpportunityFieldDescriptor.GetValue(opp), RtfBox)
+                              End Using
                               If MergeText.ToUpper.StartsWith("{\RTF1") Then
                                  ' Because some HMTL input into fields gets stored in the database twice converted to RTF hence when extracting the TXT then
                                  ' we need to perform the conversion a second time to clear it down.
-                                 MergeText = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(MergeText, New RichTextBox)
+                                 Using RtfBox As New RichTextBox
+                                     MergeText = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(MergeText, RtfBox)
+                                 End Using
                               ElseIf MergeText.ToUpper.StartsWith("<SPAN ") Then
                                  MergeText = Gallanex.Common.Classes.RTF.ConvertHtmlToPlainText(MergeText)
                               ElseIf MergeText.ToUpper.StartsWith("<!DOCTYPE ") Then
