@@ -348,7 +348,9 @@ Partial Public Class MergeDocuments
                                             RowText = String.Empty
                                         End If
                                         If RowText.ToUpper.StartsWith("{\RTF1") Then
-                                            RowText = Classes.RTF.ConvertRTFtoTXT(RowText, New RichTextBox)
+                                            Using RtfBox As New RichTextBox
+                                                RowText = Classes.RTF.ConvertRTFtoTXT(RowText, RtfBox)
+                                            End Using
                                         ElseIf RowText.ToUpper.StartsWith("<SPAN ") Then
                                             RowText = Classes.RTF.ConvertHtmlToPlainText(RowText)
                                         ElseIf RowText.ToUpper.StartsWith("<!DOCTYPE ") Then
