@@ -254,10 +254,14 @@ Partial Public Class MergeDocuments
               Select Case FieldDescriptor.ACTFieldType
                 Case Framework.Database.FieldDataType.BINARY_LARGE_OBJECT
                   Try
-                    Value = RTF.ConvertRTFtoTXT(CStr(FieldDescriptor.GetValue(Child)), New System.Windows.Forms.RichTextBox)
+                    Using RtfBox As New System.Windows.Forms.RichTextBox
+                        Value = RTF.ConvertRTFtoTXT(CStr(FieldDescriptor.GetValue(Child)), RtfBox)
+                    End Using
 
                     If Value.ToUpper.StartsWith("{\RTF1") Then
-                      Value = RTF.ConvertRTFtoTXT(Value, New System.Windows.Forms.RichTextBox)
+                      Using RtfBox As New System.Windows.Forms.RichTextBox
+                          Value = RTF.ConvertRTFtoTXT(Value, RtfBox)
+                      End Using
                     ElseIf Value.ToUpper.StartsWith("<SPAN ") Then
                       Value = RTF.ConvertHtmlToPlainText(Value)
                     ElseIf Value.ToUpper.StartsWith("<!DOCTYPE ") Then
@@ -357,7 +361,9 @@ Partial Public Class MergeDocuments
                     End If
 
                     If Value.ToUpper.StartsWith("{\RTF1") Then
-                      Value = RTF.ConvertRTFtoTXT(Value, New System.Windows.Forms.RichTextBox)
+                      Using RtfBox As New System.Windows.Forms.RichTextBox
+                          Value = RTF.ConvertRTFtoTXT(Value, RtfBox)
+                      End Using
                     ElseIf Value.ToUpper.StartsWith("<SPAN ") Then
                       Value = RTF.ConvertHtmlToPlainText(Value)
                     ElseIf Value.ToUpper.StartsWith("<!DOCTYPE ") Then
