@@ -351,9 +351,13 @@ End Enum
 
                                 Case 5 'CustomType.RTF
                                     Try
-                                        StringValue = RTF.ConvertRTFtoTXT(FieldDescriptor.GetValue(childActivity), New RichTextBox)
+                                        Using RtfBox As New RichTextBox
+                                            StringValue = RTF.ConvertRTFtoTXT(FieldDescriptor.GetValue(childActivity), RtfBox)
+                                        End Using
                                         If StringValue.ToUpper.StartsWith("{\RTF1") = True Then
-                                            StringValue = RTF.ConvertRTFtoTXT(StringValue, New RichTextBox)
+                                            Using RtfBox As New RichTextBox
+                                                StringValue = RTF.ConvertRTFtoTXT(StringValue, RtfBox)
+                                            End Using
                                         ElseIf StringValue.ToUpper.StartsWith("<SPAN ") = True Then
                                             StringValue = RTF.ConvertHtmlToPlainText(StringValue)
                                         ElseIf StringValue.ToUpper.StartsWith("<!DOCTYPE ") = True Then
@@ -455,7 +459,9 @@ End Enum
                                         End If
 
                                         If StringValue.ToUpper.StartsWith("{\RTF1") = True Then
-                                            StringValue = RTF.ConvertRTFtoTXT(StringValue, New RichTextBox)
+                                            Using RtfBox As New RichTextBox
+                                                StringValue = RTF.ConvertRTFtoTXT(StringValue, RtfBox)
+                                            End Using
                                         ElseIf StringValue.ToUpper.StartsWith("<SPAN ") = True Then
                                             StringValue = RTF.ConvertHtmlToPlainText(StringValue)
                                         ElseIf StringValue.ToUpper.StartsWith("<!DOCTYPE ") = True Then
