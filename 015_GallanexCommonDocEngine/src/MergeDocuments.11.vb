@@ -240,7 +240,9 @@ Partial Public Class MergeDocuments
                             Select Case Mfd.ACTFieldType
                                 Case Act.Framework.Database.FieldDataType.RichText
                                     Try
-                                        Singlevalue = RTF.ConvertRTFtoTXT(Mfd.GetValue(O), New System.Windows.Forms.RichTextBox)
+                                        Using RtfBox As New System.Windows.Forms.RichTextBox
+                                            Singlevalue = RTF.ConvertRTFtoTXT(Mfd.GetValue(O), RtfBox)
+                                        End Using
                                     Catch exRTF As Exception
                                         Singlevalue = EmptyReturnString
                                     End Try
