@@ -503,7 +503,9 @@ Partial Public Class MergeDocuments
                                         Case CDA.FloatField
                                             ColItem = String.Format("{0:c}", ProductFieldDescriptor.GetValue(oProduct))
                                         Case CDA.StringField
-                                            ColItem = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(CStr(ProductFieldDescriptor.GetValue(oProduct)), New RichTextBox)
+                                            Using RtfBox As New RichTextBox
+                                                ColItem = Gallanex.Common.Classes.RTF.ConvertRTFtoTXT(CStr(ProductFieldDescriptor.GetValue(oProduct)), RtfBox)
+                                            End Using
                                         Case CDA.ImageField
                                             If Not ProductFieldDescriptor.GetValue(oProduct) Is Nothing Then
                                                 ColItem = ProductFieldDescriptor.GetValue(oProduct)
