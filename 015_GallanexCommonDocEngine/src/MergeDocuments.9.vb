@@ -259,7 +259,9 @@ Partial Public Class MergeDocuments
                             Select Case FieldDescriptor.ACTFieldType
                                 Case FieldDataType.Memo
                                     Try
-                                        CellValue = RTF.ConvertRTFtoTXT(CStr(FieldDescriptor.GetValue(ChildItem)), New System.Windows.Forms.RichTextBox())
+                                        Using RtfBox As New System.Windows.Forms.RichTextBox
+                                            CellValue = RTF.ConvertRTFtoTXT(CStr(FieldDescriptor.GetValue(ChildItem)), RtfBox)
+                                        End Using
                                     Catch ex As Exception
                                         CellValue = EmptyReturnString
                                     End Try
