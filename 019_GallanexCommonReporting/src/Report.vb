@@ -1120,7 +1120,7 @@ Public Class Report
                 stind = -1
 
                 stind = RawTextString.IndexOf(LeftBracket)
-                endind = RawTextString.IndexOf(RightBracket)
+                endind = RawTextString.IndexOf(RightBracket, stind + LeftBracket.Length)
 
                 ' A left bracket with no right bracket after it would be found again on every
                 ' pass, so the loop stops here and the marker stays in the text as typed.
@@ -1128,10 +1128,9 @@ Public Class Report
                     ' The length is end minus start minus the right bracket's length, which equals
                     ' the field name's length only because both bracket pairs passed in are the
                     ' same length. Example: "Dear <<Name>>" gives start 5, end 11 and length 11 -
-                    ' 5 - 2 = 4, so "Name". If the first right bracket comes before the first left
-                    ' one, the length goes negative, Substring throws, and the caller gets an
-                    ' empty string.
-                    fieldname = RawTextString.Substring(stind + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - stind - RightBracket.Length)
+                    ' 5 - 2 = 4, so "Name". The right bracket is searched for after the left one,
+                    ' so a right bracket earlier in the text does not end the field.
+                    fieldname = RawTextString.Substring(stind + LeftBracket.Length, endind - stind - RightBracket.Length)
                     'Look for the variable is available
                     If ReportRow.Table.Columns.Contains(fieldname) Then
 
