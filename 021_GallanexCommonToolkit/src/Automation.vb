@@ -1749,7 +1749,7 @@ Public Class Automation
 
             ' Tokens are found with a plain IndexOf, so only the exact bracket strings passed in
             ' match; "%3C" in upper case is not a bracket. When a left bracket has no right
-            ' bracket anywhere, the loop stops and the text merged so far is returned.
+            ' bracket after it, the loop stops and the text merged so far is returned.
             While RawTextString.IndexOf(LeftBracket) <> -1
 
                 iCount = iCount + 1
@@ -1757,7 +1757,7 @@ Public Class Automation
                 Dim iEndOfField As Integer = -1
 
                 iStartOfField = RawTextString.IndexOf(LeftBracket)
-                iEndOfField = RawTextString.IndexOf(RightBracket)
+                iEndOfField = RawTextString.IndexOf(RightBracket, iStartOfField + LeftBracket.Length)
 
 
                 If iStartOfField <> -1 And iEndOfField <> -1 Then
@@ -1766,10 +1766,9 @@ Public Class Automation
                     ' bracket's length. That equals the name length only when both brackets are
                     ' the same length, as "<<"/">>" and "%3c"/"%3e" are. Example: in "Dear <<First
                     ' Name>>," the left bracket is at 5 and the right at 17, so the length is 17 -
-                    ' 5 - 2 = 10 and the name is "First Name". If a right bracket comes before the
-                    ' first left one, the length is negative, Substring throws, and the whole call
-                    ' returns an empty string.
-                    Dim sCurFld As String = RawTextString.Substring(iStartOfField + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - iStartOfField - RightBracket.Length)
+                    ' 5 - 2 = 10 and the name is "First Name". The right bracket is searched for
+                    ' after the left one, so a right bracket earlier in the text does not end it.
+                    Dim sCurFld As String = RawTextString.Substring(iStartOfField + LeftBracket.Length, iEndOfField - iStartOfField - RightBracket.Length)
                     Dim sCurVal As String = String.Empty
 
                     ' defaultstring is used only for names that match no contact field and are not
