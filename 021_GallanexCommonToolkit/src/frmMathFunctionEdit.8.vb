@@ -18,12 +18,12 @@ Partial Public Class frmMathFunctionEdit
 
   ''' <summary>
   ''' Returns the text with every bracketed token replaced, or an empty string if the user cancels
-  ''' any dialog or anything throws. A left bracket with no right bracket stops the loop and the
-  ''' text so far is returned.
+  ''' any dialog or anything throws. A left bracket with no right bracket after it stops the loop
+  ''' and the text so far is returned.
   ''' </summary>
   Public Function getFieldUsingBrackets(ByVal RawTextString As String, ByVal LeftBracket As String, ByVal RightBracket As String) As String
     Try
-      ' Each pass takes the first left and the first right bracket, asks the user for a value and
+      ' Each pass takes the first left and the next right bracket, asks the user for a value and
       ' replaces every copy of that token. The loop ends only when no left bracket is left, so
       ' replacement text must never contain LeftBracket, or it is picked up and prompted for
       ' again.
@@ -32,15 +32,14 @@ Partial Public Class frmMathFunctionEdit
         Dim RawFieldEndPosition As Integer = -1
 
         RawFieldStartPosition = RawTextString.IndexOf(LeftBracket)
-        RawFieldEndPosition = RawTextString.IndexOf(RightBracket)
+        RawFieldEndPosition = RawTextString.IndexOf(RightBracket, RawFieldStartPosition + LeftBracket.Length)
 
         If (Not RawFieldStartPosition = -1) And (Not RawFieldEndPosition = -1) Then
           ' Both brackets are expected to have the same length: the length here subtracts
           ' RightBracket.Length. Example with "<" and ">": in "a<Count1>b" start is 1 and the
-          ' right bracket is at 8, so Substring(2, 6) gives "Count1". A right bracket before the
-          ' first left bracket makes the length negative; Substring throws and the method returns
-          ' empty.
-          Dim sBracketedField As String = RawTextString.Substring(RawFieldStartPosition + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - RawFieldStartPosition - RightBracket.Length)
+          ' right bracket is at 8, so Substring(2, 6) gives "Count1". The right bracket is searched
+          ' for after the left one, so a right bracket earlier in the text does not end the token.
+          Dim sBracketedField As String = RawTextString.Substring(RawFieldStartPosition + LeftBracket.Length, RawFieldEndPosition - RawFieldStartPosition - RightBracket.Length)
           Dim fdt As Act.Framework.Database.FieldDataType = Act.Framework.Database.FieldDataType.Character
           If sBracketedField.ToUpper.StartsWith("Precision".ToUpper) Or sBracketedField.ToUpper.StartsWith("Count".ToUpper) Then
             Dim precisionForm As New frmSelectCustomPrecision(sBracketedField)
