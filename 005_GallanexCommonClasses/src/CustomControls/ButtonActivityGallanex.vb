@@ -480,18 +480,18 @@ Namespace CustomControls
     Public Function MergeStringUsingBrackets(RawTextString As String, LeftBracket As String, RightBracket As String, CustomRecord As Object) As String
       Try
         Dim NewTextString As String = RawTextString
-        ' The loop ends when no "[" is left, or when a "[" has no "]" anywhere. If any step
+        ' The loop ends when no "[" is left, or when a "[" has no "]" after it. If any step
         ' throws, the error is logged and an empty string is returned, not the partly merged text.
         Do Until NewTextString.IndexOf(LeftBracket) = -1
           Dim i As Integer = -1
           Dim j As Integer = -1
           i = NewTextString.IndexOf(LeftBracket)
-          j = NewTextString.IndexOf(RightBracket)
+          j = NewTextString.IndexOf(RightBracket, i + LeftBracket.Length)
           If i <> -1 And j <> -1 Then
             ' With one-character brackets the length is j - i - 1, so "[Company] call" gives i =
-            ' 0, j = 8 and the substring (1, 7) "Company". Only the first "]" in the text is used,
-            ' so every token is read as the text between the first "[" and the first "]".
-            Dim FieldName As String = NewTextString.Substring(i + LeftBracket.Length, NewTextString.IndexOf(RightBracket) - i - RightBracket.Length)
+            ' 0, j = 8 and the substring (1, 7) "Company". The "]" is searched for after the "[",
+            ' so a "]" earlier in the text does not end the token.
+            Dim FieldName As String = NewTextString.Substring(i + LeftBracket.Length, j - i - RightBracket.Length)
             Dim RecordValue As String = String.Empty
             RecordValue = getValueofCurrentRecord(FieldName).ToString
             'Replace
