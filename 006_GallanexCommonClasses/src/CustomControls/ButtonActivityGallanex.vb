@@ -519,15 +519,15 @@ Partial Public Class ButtonActivityGallanex
             If RawTextString Is Nothing Then
                 Return String.Empty
             End If
-            ' The loop stops when no LeftBracket is left, or when no RightBracket exists at all.
+            ' The loop stops when no LeftBracket is left, or when no RightBracket follows it.
             ' An unmatched left bracket then stays in the text.
             Do Until RawTextString.IndexOf(LeftBracket) = -1
                 Dim StartingBrackets As Integer = -1
                 Dim EndingBrackets As Integer = -1
                 StartingBrackets = RawTextString.IndexOf(LeftBracket)
-                EndingBrackets = RawTextString.IndexOf(RightBracket)
+                EndingBrackets = RawTextString.IndexOf(RightBracket, StartingBrackets + LeftBracket.Length)
                 If StartingBrackets <> -1 And EndingBrackets <> -1 Then
-                    Dim tmpFieldName As String = RawTextString.Substring(StartingBrackets + LeftBracket.Length, RawTextString.IndexOf(RightBracket) - StartingBrackets - RightBracket.Length)
+                    Dim tmpFieldName As String = RawTextString.Substring(StartingBrackets + LeftBracket.Length, EndingBrackets - StartingBrackets - RightBracket.Length)
                     Dim tmpFieldValue As String = String.Empty
                     tmpFieldValue = getValueofCurrentRecord(tmpFieldName).ToString
                     ' Replace changes every copy of the same token in one pass.
