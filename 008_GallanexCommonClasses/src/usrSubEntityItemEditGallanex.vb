@@ -419,9 +419,6 @@ End Property
             Me.PreferencesNetwork = Preferences
             Me.EntityViewMode = EntityViewMode
             Me.EntityTabMode = EntityTabMode
-            If Me.CurrentLayoutFileExists(CurrentLayoutFileName) = True Then
-                Me.CurrentLayoutFileName = CurrentLayoutFileName
-            End If
 
             If Not Me.EntityBindingSource Is Nothing Then
                 Me.errorProvider1.DataSource = Me.EntityBindingSource.DataSource
@@ -448,6 +445,10 @@ End Property
                 Me.Preferences_Entity = New Preferences_View(sLocalPath, strImportFolder, Me.HostFramework.CurrentDatabase, Me.EntityName, Me.PreferencesNetwork.SharedPreferences, "")
 
 
+            End If
+
+            If Me.CurrentLayoutFileExists(CurrentLayoutFileName) = True Then
+                Me.CurrentLayoutFileName = CurrentLayoutFileName
             End If
 
             '=========================================================
@@ -1268,11 +1269,10 @@ End Property
                 Next i
                 Me.UpdateNavBar()
 
+                objEventArgsIn = New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
+                RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, objEventArgsIn)
             End If
             '==============================================================
-
-            objEventArgsIn = New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource)
-            RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, objEventArgsIn)
 
         Catch ex As Exception
 
@@ -1338,13 +1338,15 @@ End Property
 
             Application.DoEvents()
 
-            PrintForm1.Print(Me.FindForm, PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
-
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing = False Then
-                ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            End If
-            Me.usrPanelNavBar.Visible = True
-            Me.BackColor = currBackcolor
+            Try
+                PrintForm1.Print(Me.FindForm, PowerPacks.Printing.PrintForm.PrintOption.CompatibleModeClientAreaOnly)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) Is Nothing = False Then
+                    ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                End If
+                Me.usrPanelNavBar.Visible = True
+                Me.BackColor = currBackcolor
+            End Try
 
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
@@ -1556,7 +1558,7 @@ End Property
 
                                                     Else
                                                         If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                            expConandID = CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact))
+                                                            expConandID = ToFormulaValue(CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact)))
                                                         Else
                                                             expConandID = StripNonNumeric(CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact)))
 
@@ -1620,7 +1622,7 @@ End Property
                                         If blnParentEntityManagerField = True Then
 
                                             If Not objACTField.GetValue(ParentEntityItem) Is Nothing Then
-                                                expConandID = CStr(objACTField.GetValue(ParentEntityItem))
+                                                expConandID = ToFormulaValue(CStr(objACTField.GetValue(ParentEntityItem)))
 
                                             Else
                                                 Select Case objACTField.ACTFieldType
@@ -1636,7 +1638,7 @@ End Property
 
                                         Else
                                             If Not objACTField.GetValue(Me.EntityBindingSource.Current()) Is Nothing Then
-                                                expConandID = CStr(objACTField.GetValue(Me.EntityBindingSource.Current()))
+                                                expConandID = ToFormulaValue(CStr(objACTField.GetValue(Me.EntityBindingSource.Current())))
 
                                             Else
                                                 Select Case objACTField.ACTFieldType
@@ -1677,7 +1679,7 @@ End Property
 
                             objResults = GetMathResults(oDataRow, txtexpression)
                             If Not objResults Is Nothing Then
-                                blnMathExpressionHad = UpdateMathFieldResults(oDataRow, objResults, blnTxtExpressionGood)
+                                blnMathExpressionHad = UpdateMathFieldResults(oDataRow, objResults, blnTxtExpressionGood) Or blnMathExpressionHad
                             End If
                         Catch ex As Exception
                             MessageBox.Show("Error in formula." & vbCr & vbCr & "Formula   :    " & oDataRow("Formula").ToString & vbCr & vbCr & "Expression:    " & txtexpression, "Math", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1722,7 +1724,7 @@ End Property
                 If Not objMathFieldDescriptor.Alias = vbNullString Then
                     strMathFieldAlias = objMathFieldDescriptor.Alias.ToUpper
                 Else
-                    strMathFieldAlias = objMathFieldDescriptor.Name
+                    strMathFieldAlias = objMathFieldDescriptor.Name.ToUpper
                 End If
 
                 Dim DRCollection As System.Data.DataRow()
@@ -1798,7 +1800,7 @@ End Property
                                                         oContact = oContacts(0)
                                                         If Not objACTGoup_FieldDescriptor_Contacts.GetValue(oContact) Is Nothing Then
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                expConandID = CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact))
+                                                                expConandID = ToFormulaValue(CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact)))
                                                             Else
                                                                 expConandID = StripNonNumeric(CStr(objACTGoup_FieldDescriptor_Contacts.GetValue(oContact)))
 
@@ -1849,7 +1851,7 @@ End Property
                                                         If Not objACTGoup_FieldDescriptor_Company.GetValue(oACTObject) Is Nothing Then
 
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                expConandID = CStr(objACTGoup_FieldDescriptor_Company.GetValue(oACTObject))
+                                                                expConandID = ToFormulaValue(CStr(objACTGoup_FieldDescriptor_Company.GetValue(oACTObject)))
                                                             Else
                                                                 expConandID = StripNonNumeric(CStr(objACTGoup_FieldDescriptor_Company.GetValue(oACTObject)))
                                                             End If
@@ -1898,7 +1900,7 @@ End Property
                                                         oACTObject = oACTObjectCollection(0)
                                                         If Not objACTGoup_FieldDescriptor_Group.GetValue(oACTObject) Is Nothing Then
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                expConandID = CStr(objACTGoup_FieldDescriptor_Group.GetValue(oACTObject))
+                                                                expConandID = ToFormulaValue(CStr(objACTGoup_FieldDescriptor_Group.GetValue(oACTObject)))
                                                             Else
                                                                 expConandID = StripNonNumeric(CStr(objACTGoup_FieldDescriptor_Group.GetValue(oACTObject)))
 
@@ -1950,7 +1952,7 @@ End Property
                                                         oACTObject = oACTObjectCollection(0)
                                                         If Not objACTGoup_FieldDescriptor_Opportunities.GetValue(oACTObject) Is Nothing Then
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                expConandID = CStr(objACTGoup_FieldDescriptor_Opportunities.GetValue(oACTObject))
+                                                                expConandID = ToFormulaValue(CStr(objACTGoup_FieldDescriptor_Opportunities.GetValue(oACTObject)))
 
                                                             Else
                                                                 expConandID = StripNonNumeric(CStr(objACTGoup_FieldDescriptor_Opportunities.GetValue(oACTObject)))
@@ -2047,7 +2049,7 @@ End Property
                                                         Case Else
 
                                                             If sender.text Is Nothing = False Then
-                                                                expConandID = sender.text
+                                                                expConandID = ToFormulaValue(CStr(sender.text))
                                                             Else
                                                                 expConandID = ""
 
@@ -2064,7 +2066,7 @@ End Property
                                                             Dim objACTDevX As New System.Windows.Forms.RichTextBox
 
                                                             If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                expConandID = Gallanex.Common.Classes.CustomSubEntity.GetValueFromParent(HostFramework, ExpressionField, ExpressionTable.Substring(5), objParentEntity_ACTField.GetValue(Me.EntityBindingSource.Current()).ToString, ParentEntityItem, objACTDevX)
+                                                                expConandID = ToFormulaValue(Gallanex.Common.Classes.CustomSubEntity.GetValueFromParent(HostFramework, ExpressionField, ExpressionTable.Substring(5), objParentEntity_ACTField.GetValue(Me.EntityBindingSource.Current()).ToString, ParentEntityItem, objACTDevX))
                                                             Else
                                                                 expConandID = StripNonNumeric(Gallanex.Common.Classes.CustomSubEntity.GetValueFromParent(HostFramework, ExpressionField, ExpressionTable.Substring(5), objParentEntity_ACTField.GetValue(Me.EntityBindingSource.Current()).ToString, ParentEntityItem, objACTDevX))
 
@@ -2091,7 +2093,7 @@ End Property
                                                                 End If
                                                             Else
                                                                 If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                    expConandID = CStr(objACTField.GetValue(Me.EntityBindingSource.Current()))
+                                                                    expConandID = ToFormulaValue(CStr(objACTField.GetValue(Me.EntityBindingSource.Current())))
                                                                 Else
                                                                     expConandID = StripNonNumeric(CStr(objACTField.GetValue(Me.EntityBindingSource.Current())))
 
@@ -2138,7 +2140,7 @@ End Property
 
                                     objResults = GetMathResults(oDataRow, txtexpression)
                                     If Not objResults Is Nothing Then
-                                        blnMathExpressionHad = UpdateMathFieldResults(oDataRow, objResults, blnTxtExpressionGood)
+                                        blnMathExpressionHad = UpdateMathFieldResults(oDataRow, objResults, blnTxtExpressionGood) Or blnMathExpressionHad
 
                                     End If
                                 Catch ex As Exception
@@ -2358,6 +2360,15 @@ End Property
 
         End Try
         Return True
+    End Function
+
+    ''' <summary>
+    ''' A field's text as a formula takes it: empty text, numbers, dates and yes/no values stay as
+    ''' they are, any other text becomes a VB string literal, so it is never compiled as code.
+    ''' </summary>
+    Private Shared Function ToFormulaValue(ByVal value As String) As String
+        If String.IsNullOrEmpty(value) OrElse IsNumeric(value) OrElse IsDate(value) OrElse Boolean.TryParse(value, Nothing) Then Return value
+        Return ToVBStringLiteral(value)
     End Function
 
     Private Shared Function ToVBStringLiteral(ByVal value As String) As String
