@@ -472,11 +472,6 @@ Public Class usrSubEntityItemEditGallanex
             Me.EntityViewMode = EntityViewMode
             Me.EntityTabMode = EntityTabMode
 
-            ' The layout check uses PreferencesNetwork, HostApplication and HostFramework, so it
-            ' has to come after they are assigned.
-            If CurrentLayoutFileExists(CurrentLayoutFileName) Then
-                Me.CurrentLayoutFileName = CurrentLayoutFileName
-            End If
             ' The ErrorProvider watches the same data source and member as the binding source, so
             ' errors the records report appear next to their bound controls.
             If (Not Me.EntityBindingSource Is Nothing) Then
@@ -495,6 +490,12 @@ Public Class usrSubEntityItemEditGallanex
                 Me.PreferencesNetwork.PreferenceFolderShared = NetworkFolder + "\Gallanex\Toolkit\"
             End If
             If Me.Preferences_Entity Is Nothing Then Me.Preferences_Entity = New Preferences_View(WorkingDirectory, NetworkFolder, Me.HostFramework.CurrentDatabase, EntityName, Me.PreferencesNetwork.SharedPreferences, String.Empty)
+
+            ' The layout check uses PreferencesNetwork, HostApplication and HostFramework, so it
+            ' comes after they are assigned and the preferences and their shared folder defaulted.
+            If CurrentLayoutFileExists(CurrentLayoutFileName) Then
+                Me.CurrentLayoutFileName = CurrentLayoutFileName
+            End If
         Catch ex As Exception
             Throw
         End Try
@@ -1277,8 +1278,7 @@ Public Class usrSubEntityItemEditGallanex
 
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal ea As System.EventArgs) Handles usrPanelNavBar.btnNewClick
         Try
-            ' If the save fails, no item is added, but CustomSubEntityNew below is still raised
-            ' for the unchanged current record.
+            ' If the save fails, no item is added and CustomSubEntityNew is not raised.
             If SaveChanges() Then
 
                 ' The contact, company, group and opportunity lists are read from the record being
@@ -1312,8 +1312,8 @@ Public Class usrSubEntityItemEditGallanex
                     End If
                 Next
                 UpdateNavBar()
+                RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing))
             End If
-            RaiseEvent CustomSubEntityNew(EntityBindingSource.Current, New CustomEntityItemEventArgs(EntityBindingSource.Current, ParentEntityItem, EntityName, EntityManager, EntityBindingSource, Nothing, Nothing))
         Catch ex As Exception
             Gallanex.Common.Utilities.LogError.Write(ex, "btnNew_Click")
         End Try
