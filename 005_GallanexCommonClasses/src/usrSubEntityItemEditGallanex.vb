@@ -463,10 +463,6 @@ Partial Public Class usrSubEntityItemEditGallanex
 
             Me.EntityViewMode = EntityViewMode
             Me.EntityTabMode = EntityTabMode
-            ' Must stay after EntityManager and PreferencesNetwork are assigned, because
-            ' CurrentLayoutFileExists builds the shared layout path from
-            ' PreferencesNetwork.PreferenceFolderShared and EntityName.
-            If CurrentLayoutFileExists(CurrentLayoutFileName) Then Me.CurrentLayoutFileName = CurrentLayoutFileName
 
             If Me.EntityBindingSource IsNot Nothing Then
                 errorProvider1.DataSource = Me.EntityBindingSource.DataSource
@@ -492,6 +488,10 @@ Partial Public Class usrSubEntityItemEditGallanex
             If Me.Preferences_Entity Is Nothing Then
                 Me.Preferences_Entity = New Preferences_View(PreferencesDesktop, PreferencesNetworkPath, Me.HostFramework.CurrentDatabase, Me.EntityName, PreferencesNetwork.SharedPreferences, String.Empty)
             End If
+            ' Must stay after EntityManager and PreferencesNetwork are assigned and defaulted,
+            ' because CurrentLayoutFileExists builds the shared layout path from
+            ' PreferencesNetwork.PreferenceFolderShared and EntityName.
+            If CurrentLayoutFileExists(CurrentLayoutFileName) Then Me.CurrentLayoutFileName = CurrentLayoutFileName
         Catch
             Throw
         End Try
@@ -1247,7 +1247,7 @@ Partial Public Class usrSubEntityItemEditGallanex
 
     ''' <summary>
     ''' The new item gets the current item's contact, company, group and opportunity lists.
-    ''' CustomSubEntityNew is raised even when the save fails and nothing was added.
+    ''' CustomSubEntityNew is raised only when the save succeeded and the item was added.
     ''' </summary>
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal ea As System.EventArgs) Handles usrPanelNavBar.btnNewClick
         Try
@@ -1274,10 +1274,10 @@ Partial Public Class usrSubEntityItemEditGallanex
                 Next
 
                 UpdateNavBar()
-            End If
 
-            Dim ce As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
-            RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, ce)
+                Dim ce As New CustomEntityItemEventArgs(Me.EntityBindingSource.Current, Me.ParentEntityItem, Me.EntityName, Me.EntityManager, Me.EntityBindingSource, Nothing, Nothing)
+                RaiseEvent CustomSubEntityNew(Me.EntityBindingSource.Current, ce)
+            End If
         Catch ex As Exception
             LogError.Write(ex, "btnNew_Click")
         End Try
@@ -1334,16 +1334,19 @@ Partial Public Class usrSubEntityItemEditGallanex
             If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = False
 
             ' The nav bar and designer toolbar are hidden and the background made white. DoEvents
-            ' repaints before the form image is printed; everything is restored afterwards.
+            ' repaints before the form image is printed; everything is restored afterwards, also
+            ' when printing fails.
             Dim c As System.Drawing.Color = Me.BackColor
             Me.BackColor = Color.White
             System.Windows.Forms.Application.DoEvents()
 
-            PrintForm1.Print(Me.FindForm, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
-
-            If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
-            Me.usrPanelNavBar.Visible = True
-            Me.BackColor = c
+            Try
+                PrintForm1.Print(Me.FindForm, Microsoft.VisualBasic.PowerPacks.Printing.PrintForm.PrintOption.FullWindow)
+            Finally
+                If ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me) IsNot Nothing Then ACTAPPFunctions.FindControlByName("usrDesignerToolbar", Me).Visible = True
+                Me.usrPanelNavBar.Visible = True
+                Me.BackColor = c
+            End Try
         Catch ex As Exception
             LogError.Write(ex, "usrPanelNavBar_BtnPrintClick")
         End Try
