@@ -372,9 +372,6 @@ Public Class usrSubEntityItemEditGallanex
             Me._EntityViewMode = EntityViewMode
             Me._EntityTabMode = EntityTabMode
 
-            If CurrentLayoutFileExists(CurrentLayoutFileName) Then
-                Me.CurrentLayoutFileName = CurrentLayoutFileName
-            End If
             If Not EntityBindingSource Is Nothing Then
                 errorProvider1.DataSource = EntityBindingSource.DataSource
                 errorProvider1.DataMember = EntityBindingSource.DataMember
@@ -391,6 +388,9 @@ Public Class usrSubEntityItemEditGallanex
             End If
             If Me.Preferences_Entity Is Nothing Then
                 Me.Preferences_Entity = New Preferences_View(cPath, SharedPath, Me.HostFramework.CurrentDatabase, EntityName, PreferencesNetwork.SharedPreferences, String.Empty)
+            End If
+            If CurrentLayoutFileExists(CurrentLayoutFileName) Then
+                Me.CurrentLayoutFileName = CurrentLayoutFileName
             End If
 
         Catch ex As Exception
