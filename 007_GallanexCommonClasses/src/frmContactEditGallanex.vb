@@ -1550,7 +1550,7 @@ Public Class frmContactEditGallanex
                             Dim objResults As Object = Nothing
                             objResults = GetMathResults(drFormula, txtexpression)
                             If Not objResults Is Nothing Then
-                                UpdateMathFieldResultsWereCalculated = UpdateMathFieldResults(drFormula, objResults, isTxtExpressionGood)
+                                UpdateMathFieldResultsWereCalculated = UpdateMathFieldResults(drFormula, objResults, isTxtExpressionGood) Or UpdateMathFieldResultsWereCalculated
                             End If
 
                         Catch ex As Exception
@@ -1840,7 +1840,7 @@ Public Class frmContactEditGallanex
                                     Dim objResults As Object = Nothing
                                     objResults = GetMathResults(drFormula, txtexpression)
                                     If Not objResults Is Nothing Then
-                                        UpdateMathFieldResultsWereCalculated = UpdateMathFieldResults(drFormula, objResults, isTxtExpressionGood)
+                                        UpdateMathFieldResultsWereCalculated = UpdateMathFieldResults(drFormula, objResults, isTxtExpressionGood) Or UpdateMathFieldResultsWereCalculated
                                     End If
 
                                 Catch ex As Exception
