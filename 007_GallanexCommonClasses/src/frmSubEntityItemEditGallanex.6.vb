@@ -373,7 +373,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                     If oobj Is Nothing = False Then
                                         ' Each call overwrites the flag. The last formula that
                                         ' returned a result decides whether the form is refreshed.
-                                        FoundMathFunctionActiveOnLoad = UpdateMathFieldResults(oRow2, oobj, _RunMathFormula)
+                                        FoundMathFunctionActiveOnLoad = UpdateMathFieldResults(oRow2, oobj, _RunMathFormula) Or FoundMathFunctionActiveOnLoad
                                     End If
                                 Catch ex As Exception
                                     ' An evaluation error shows the stored formula and the
