@@ -324,6 +324,36 @@ Public Class DynamicLibraries
     End Function
 
     ''' <summary>
+    ''' A property name not yet in UsedNames (VB names ignore case): a name taken by an earlier
+    ''' field gets the first free number, "Phone" then "Phone2". The name is added to UsedNames.
+    ''' </summary>
+    Private Shared Function UniqueName(ByVal Name As String, ByVal UsedNames As System.Collections.Generic.List(Of String)) As String
+        Dim Result As String = Name
+        Dim Suffix As Integer = 1
+        Do While UsedNames.Contains(Result.ToUpper)
+            Suffix += 1
+            Result = Name & Suffix.ToString
+        Loop
+        UsedNames.Add(Result.ToUpper)
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' The display name as text inside a generated string literal: each quote character the
+    ''' compiler reads as a quote (straight or curly) is doubled and each line break becomes a
+    ''' space, so the literal stays closed on its line.
+    ''' </summary>
+    Private Shared Function ToLiteralText(ByVal Text As String) As String
+        For Each Quote As Char In New Char() {ChrW(34), ChrW(&H201C), ChrW(&H201D)}
+            Text = Text.Replace(Quote.ToString, Quote & Quote)
+        Next
+        For Each LineBreak As Char In New Char() {ChrW(13), ChrW(10), ChrW(&H85), ChrW(&H2028), ChrW(&H2029)}
+            Text = Text.Replace(LineBreak, " "c)
+        Next
+        Return Text
+    End Function
+
+    ''' <summary>
     ''' Create the Opportunity Class VB Code for the Opportunity object. Adds Accessor Methods for each Attribute in the database table.
     ''' </summary>
     Public Shared Function OpportunityClassCode(ByVal HostFramework As Act.Framework.ActFramework) As String
@@ -462,6 +492,7 @@ Public Class DynamicLibraries
             ' read fails, the Catch below swallows it: properties already appended stay, End Class
             ' is still added, and the class may have only the fixed members above.
             Dim FieldsCollection As Act.Framework.ComponentModel.DBFieldDescriptor() = CType(HostFramework.Opportunities, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each Field As Object In FieldsCollection
                 'Description=Display Name
                 Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
@@ -469,8 +500,9 @@ Public Class DynamicLibraries
                 ' the generated class. The test is done in upper case because VB names ignore
                 ' case.
                 If Not Description.ToUpper = "OPPORTUNITY" Then
+                    Description = UniqueName(Description, UsedNames)
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append("        <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append("        <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(Field.DisplayName) & ".""" & ")> _" & System.Environment.NewLine)
                     ' The ReadOnly keyword here and the If before the Set block both test
                     ' IsReadOnly and must stay in step. A ReadOnly property with a Set block, or a
                     ' plain property without one, does not compile.
@@ -604,14 +636,16 @@ Public Class DynamicLibraries
             ' Any exception while listing or emitting fields is swallowed. Properties already
             ' appended stay and End Class is still added, so the class text is always closed.
             Dim FieldsCollection As Act.Framework.Groups.GroupFieldDescriptor() = HostFramework.Groups.GetGroupFieldDescriptors
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each Field As Act.Framework.Groups.GroupFieldDescriptor In FieldsCollection
                 'Description=Display Name
                 Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A field whose stripped display name is Group, in any letter case, gets no
                 ' property.
                 If Not Description.ToUpper = "GROUP" Then
+                    Description = UniqueName(Description, UsedNames)
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(Field.DisplayName) & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
@@ -732,14 +766,16 @@ Public Class DynamicLibraries
             ' Any exception while listing or emitting fields is swallowed. Properties already
             ' appended stay and End Class is still added.
             Dim FieldsCollection As Act.Framework.Companies.CompanyFieldDescriptor() = HostFramework.Companies.GetCompanyFieldDescriptors
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each Field As Act.Framework.Companies.CompanyFieldDescriptor In FieldsCollection
                 'Description=Display Name
                 Dim Description As String = ToIdentifier(StripInvalidCharacters(Field.DisplayName, ""))
                 ' A property named Company would clash with the private Company field; VB names
                 ' ignore case, hence the upper-case test.
                 If Not Description.ToUpper = "COMPANY" Then
+                    Description = UniqueName(Description, UsedNames)
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(Field.DisplayName) & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
@@ -886,6 +922,7 @@ Public Class DynamicLibraries
             ' Any exception while listing or emitting fields is swallowed. Properties already
             ' appended stay and End Class is still added.
             Dim FieldsCollection As Act.Framework.Contacts.ContactFieldDescriptor() = HostFramework.Contacts.GetContactFieldDescriptors
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each Field As Act.Framework.Contacts.ContactFieldDescriptor In FieldsCollection
                 Dim Status As String
                 If Field.DisplayName.Contains("Status") Then
@@ -896,8 +933,9 @@ Public Class DynamicLibraries
                 ' A property named Contact would clash with the private Contact field; VB names
                 ' ignore case, hence the upper-case test.
                 If Not Description.ToUpper = "CONTACT" Then
+                    Description = UniqueName(Description, UsedNames)
                     Dim Returns As String = GetAsString(Field.ACTFieldType)
-                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & Field.DisplayName.Replace("""", """""") & ".""" & ")> _" & System.Environment.NewLine)
+                    myCodeString.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(Field.DisplayName) & ".""" & ")> _" & System.Environment.NewLine)
                     myCodeString.Append("    Public " & IIf(Field.IsReadOnly, "ReadOnly", "") & " Property " & Description & "() " & Returns & "" & System.Environment.NewLine)
                     myCodeString.Append("        Get" & System.Environment.NewLine)
                     myCodeString.Append("            Return GetValue(""" & Field.ColumnName & """)" & System.Environment.NewLine)
