@@ -238,7 +238,7 @@ Public Class DynamicLibraries
     ''' the replacement, the characters are simply removed: "E-mail Address" becomes "EmailAddress".
     ''' A Nothing replacement becomes vbNullChar. Letters, digits and underscore are kept. Two
     ''' display names that differ only in removed characters, such as "Phone #" and "Phone", give
-    ''' the same text. Their class then gets two properties of one name.
+    ''' the same text; the class builders then number the second one (UniqueName).
     ''' </summary>
     Public Shared Function StripInvalidCharacters(ByVal TextString As String, ByVal ReplacmentCharacter As String) As String
         If ReplacmentCharacter Is Nothing Then ReplacmentCharacter = Microsoft.VisualBasic.vbNullChar
@@ -286,6 +286,36 @@ Public Class DynamicLibraries
         Dim Result As String = Name.Replace("[", "").Replace("]", "").Replace("{", "").Replace("}", "").Replace(";", "")
         If Result.Length > 0 AndAlso Char.IsDigit(Result(0)) Then Result = "_" & Result
         Return Result
+    End Function
+
+    ''' <summary>
+    ''' A property name not yet in UsedNames (VB names ignore case): a name taken by an earlier
+    ''' field gets the first free number, "Phone" then "Phone2". The name is added to UsedNames.
+    ''' </summary>
+    Private Shared Function UniqueName(ByVal Name As String, ByVal UsedNames As System.Collections.Generic.List(Of String)) As String
+        Dim Result As String = Name
+        Dim Suffix As Integer = 1
+        Do While UsedNames.Contains(Result.ToUpper)
+            Suffix += 1
+            Result = Name & Suffix.ToString
+        Loop
+        UsedNames.Add(Result.ToUpper)
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' The display name as text inside a generated string literal: each quote character the
+    ''' compiler reads as a quote (straight or curly) is doubled and each line break becomes a
+    ''' space, so the literal stays closed on its line.
+    ''' </summary>
+    Private Shared Function ToLiteralText(ByVal Text As String) As String
+        For Each Quote As Char In New Char() {ChrW(34), ChrW(&H201C), ChrW(&H201D)}
+            Text = Text.Replace(Quote.ToString, Quote & Quote)
+        Next
+        For Each LineBreak As Char In New Char() {ChrW(13), ChrW(10), ChrW(&H85), ChrW(&H2028), ChrW(&H2029)}
+            Text = Text.Replace(LineBreak, " "c)
+        Next
+        Return Text
     End Function
 #Region "Class Models"
     ''' <summary>
@@ -417,6 +447,7 @@ Public Class DynamicLibraries
             ' bound late, at generation time. If the cast or any member access fails, the catch
             ' below stops the property list at that point, and End Class is still appended after
             ' it.
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each FieldDescriptor As Object In CType(HostFramework.Opportunities, Act.Framework.MutableEntities.MutableEntityManager).GetFieldDescriptors()
                 ' With "" as the replacement, the property name is the display name with spaces
                 ' and punctuation removed.
@@ -425,10 +456,11 @@ Public Class DynamicLibraries
                 ' are case-insensitive, so such a property would share its name with the private
                 ' Opportunity member.
                 If strDisplayName.ToUpper <> "OPPORTUNITY" Then
+                    strDisplayName = UniqueName(strDisplayName, UsedNames)
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
                     ' The Description attribute keeps the display name exactly as it was before
                     ' stripping.
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(CStr(FieldDescriptor.DisplayName)) & "."")> _" & vbNewLine)
                     ' ReadOnly is written here only when IsReadOnly is true, and the Set block
                     ' below is written only when it is false. Both decisions must come from the
                     ' same flag. VB rejects a ReadOnly property that has a Set, and also a plain
@@ -548,14 +580,16 @@ Public Class DynamicLibraries
 
             ' Descriptors come from GetGroupFieldDescriptors. Any failure stops the property list
             ' where it is, and End Class is still appended.
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each DBFieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetGroupFieldDescriptors()
 
                 Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(DBFieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Group, in any case, is not turned into a
                 ' property.
                 If strDisplayName.ToUpper <> "GROUP" Then
+                    strDisplayName = UniqueName(strDisplayName, UsedNames)
                     Dim strFieldType As String = GetAsString(DBFieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(DBFieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(CStr(DBFieldDescriptor.DisplayName)) & "."")> _" & vbNewLine)
 
                     ReturnValue.Append("    Public " & IIf(DBFieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
 
@@ -667,14 +701,16 @@ Public Class DynamicLibraries
 
         Try
 
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each FieldDescriptor As Act.Framework.Companies.CompanyFieldDescriptor In HostFramework.Companies.GetCompanyFieldDescriptors()
 
                 Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(FieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Company is skipped, because a property of that
                 ' name would share its name with the private Company member.
                 If strDisplayName.ToUpper <> "COMPANY" Then
+                    strDisplayName = UniqueName(strDisplayName, UsedNames)
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(CStr(FieldDescriptor.DisplayName)) & "."")> _" & vbNewLine)
                     ReturnValue.Append("    Public " & IIf(FieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
                     ReturnValue.Append("        Get" & vbNewLine)
                     ReturnValue.Append("            Return GetValue(""" & FieldDescriptor.ColumnName & """)" & vbNewLine)
@@ -804,13 +840,15 @@ Public Class DynamicLibraries
         Try
             ' A failure while listing contact fields ends the property list at that point, and End
             ' Class is still appended.
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each FieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors()
                 Dim strDisplayName As String = ToIdentifier(StripInvalidCharacters(FieldDescriptor.DisplayName, ""))
                 ' A field whose stripped name is Contact is skipped, because a property of that
                 ' name would share its name with the private Contact member.
                 If strDisplayName.ToUpper <> "CONTACT" Then
+                    strDisplayName = UniqueName(strDisplayName, UsedNames)
                     Dim strFieldType As String = GetAsString(FieldDescriptor.ACTFieldType)
-                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & CStr(FieldDescriptor.DisplayName).Replace("""", """""") & "."")> _" & vbNewLine)
+                    ReturnValue.Append(" <System.ComponentModel.Description(""DisplayName =" & ToLiteralText(CStr(FieldDescriptor.DisplayName)) & "."")> _" & vbNewLine)
                     ReturnValue.Append("    Public " & IIf(FieldDescriptor.IsReadOnly, "ReadOnly", "") & " Property " & strDisplayName & "() " & strFieldType & vbNewLine)
                     ReturnValue.Append("        Get" & vbNewLine)
                     ReturnValue.Append("            Return GetValue(""" & FieldDescriptor.ColumnName & """)" & vbNewLine)
