@@ -377,6 +377,36 @@ Public Class DynamicLibraries
     End Function
 
     ''' <summary>
+    ''' A property name not yet in UsedNames (VB names ignore case): a name taken by an earlier
+    ''' field gets the first free number, "Phone" then "Phone2". The name is added to UsedNames.
+    ''' </summary>
+    Private Shared Function UniqueName(ByVal Name As String, ByVal UsedNames As System.Collections.Generic.List(Of String)) As String
+        Dim Result As String = Name
+        Dim Suffix As Integer = 1
+        Do While UsedNames.Contains(Result.ToUpper)
+            Suffix += 1
+            Result = Name & Suffix.ToString
+        Loop
+        UsedNames.Add(Result.ToUpper)
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' The display name as text inside a generated string literal: each quote character the
+    ''' compiler reads as a quote (straight or curly) becomes a single quote and each line break a
+    ''' space, so the literal stays closed on its line.
+    ''' </summary>
+    Private Shared Function ToLiteralText(ByVal Text As String) As String
+        For Each Quote As Char In New Char() {ChrW(34), ChrW(&H201C), ChrW(&H201D)}
+            Text = Text.Replace(Quote, "'"c)
+        Next
+        For Each LineBreak As Char In New Char() {ChrW(13), ChrW(10), ChrW(&H85), ChrW(&H2028), ChrW(&H2029)}
+            Text = Text.Replace(LineBreak, " "c)
+        Next
+        Return Text
+    End Function
+
+    ''' <summary>
     ''' This builds the source of the Opportunity wrapper class: fixed members first, then one
     ''' property per field descriptor, then End Class. Its SetValue chooses between two
     ''' descriptor lookups by host version.
@@ -519,8 +549,9 @@ Public Class DynamicLibraries
             ' The generated properties share the class with the fixed members above: Created,
             ' ID, IsNew, HasChanges, LastEditor, LastModified, Save, Update, GetValue,
             ' SetValue and SetRecordManager. A field whose display name strips to one of these
-            ' names, or two fields that strip to the same text, produce two members of one
-            ' name, which the compiler rejects.
+            ' names produces two members of one name, which the compiler rejects. Two fields
+            ' that strip to the same text get distinct names through UniqueName.
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each cField As Act.Framework.ComponentModel.DBFieldDescriptor In HostFramework.Opportunities.GetFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
                 sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
@@ -528,14 +559,16 @@ Public Class DynamicLibraries
                 ' identifiers ignore case. A property stripped to "Opportunity" in any casing
                 ' would duplicate that field, so the comparison is made upper-case.
                 If sFieldName.ToUpper <> "OPPORTUNITY" Then
+                    sFieldName = UniqueName(sFieldName, UsedNames)
 
 
                     Dim sConvertAs As String = GetAsString(CType(cField.ACTFieldType, Act.Framework.Database.FieldDataType))
 
                     ' The display name is written inside a VB string literal, so each double
-                    ' quote becomes a single quote to keep the literal closed. For example,
+                    ' quote becomes a single quote and each line break a space to keep the
+                    ' literal closed (ToLiteralText). For example,
                     ' Size "XL" gives the attribute text DisplayName =Size 'XL'.
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & ToLiteralText(cField.DisplayName) & ".""" & ")> _" & vbNewLine)
                     ' For a writable Character field shown as "E-mail Address", this emits "
                     ' Public  Property EmailAddress()  As String". The doubled spaces come
                     ' from the empty IIf branch and the leading space of sConvertAs, and the
@@ -674,16 +707,18 @@ Public Class DynamicLibraries
         '-----------------------------------------
         Try
 
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each cField As Act.Framework.Groups.GroupFieldDescriptor In HostFramework.Groups.GetGroupFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
                 sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
                 ' A field whose display name strips to "Group" in any casing is left out of
                 ' the generated properties.
                 If sFieldName.ToUpper <> "GROUP" Then
+                    sFieldName = UniqueName(sFieldName, UsedNames)
 
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & ToLiteralText(cField.DisplayName) & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
@@ -808,6 +843,7 @@ Public Class DynamicLibraries
         '-----------------------------------------
         Try
 
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each cField As Act.Framework.Companies.CompanyFieldDescriptor In HostFramework.Companies.GetCompanyFieldDescriptors
                 Dim sFieldName As String = cField.DisplayName
                 sFieldName = ToIdentifier(StripInvalidCharacters(sFieldName, ""))
@@ -815,11 +851,12 @@ Public Class DynamicLibraries
                 ' ignore case, so a field whose display name strips to "Company" in any casing
                 ' is left out.
                 If sFieldName.ToUpper <> "COMPANY" Then
+                    sFieldName = UniqueName(sFieldName, UsedNames)
 
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
 
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & ToLiteralText(cField.DisplayName) & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
@@ -967,6 +1004,7 @@ Public Class DynamicLibraries
         '-----------------------------------------
         Try
 
+            Dim UsedNames As New System.Collections.Generic.List(Of String)
             For Each cField As Act.Framework.Contacts.ContactFieldDescriptor In HostFramework.Contacts.GetContactFieldDescriptors
                 Dim sFieldName As String
                 sFieldName = cField.DisplayName
@@ -975,9 +1013,10 @@ Public Class DynamicLibraries
                 ' ignore case, so a field whose display name strips to "Contact" in any casing
                 ' is left out.
                 If sFieldName.ToUpper <> "CONTACT" Then
+                    sFieldName = UniqueName(sFieldName, UsedNames)
 
                     Dim sConvertAs As String = GetAsString(cField.ACTFieldType)
-                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & Replace(cField.DisplayName, """", "'") & ".""" & ")> _" & vbNewLine)
+                    sbTemp.Append(" <System.ComponentModel.Description(""" & "DisplayName =" & ToLiteralText(cField.DisplayName) & ".""" & ")> _" & vbNewLine)
                     sbTemp.Append("    Public " & IIf(cField.IsReadOnly = True, "ReadOnly", "") & " Property " & sFieldName & "() " & sConvertAs & vbNewLine)
                     sbTemp.Append("        Get" & vbNewLine)
                     sbTemp.Append("            Return GetValue(""" & cField.ColumnName & """)" & vbNewLine)
