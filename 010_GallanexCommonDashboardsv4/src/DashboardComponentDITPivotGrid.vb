@@ -277,10 +277,6 @@ Public Class DashboardComponentDITPivotGrid
                 InitializeDashboard()
 
             Else
-                If frameworkDashboardComponent IsNot Nothing Then
-                    RemoveHandler frameworkDashboardComponent.Connected, AddressOf OnRefreshData
-                    RemoveHandler frameworkDashboardComponent.Display, AddressOf OnDisplay
-                End If
                 RemoveHandler Me.FilterClick, AddressOf mybase_FilterClick
                 If Me.usrViewSubGenericDashBoard IsNot Nothing Then
                     Me.usrViewSubGenericDashBoard.Dispose()
