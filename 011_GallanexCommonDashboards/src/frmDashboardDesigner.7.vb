@@ -70,10 +70,11 @@ Partial Public Class frmDashboardDesigner
                 Dim s As String = String.Empty
                 ' This default stays in use unless a select-list item matches the field.
                 s = "SELECT DISTINCT [" + e.FilterCondition.Field.DataMember + "] FROM [" + TableName + "] ORDER BY [" + e.FilterCondition.Field.DataMember + "] ASC"
-                ' The select list is everything before the first FROM in an uppercased copy. If
+                ' The select list is everything before the first word FROM in an uppercased copy. If
                 ' there is no FROM, Substring throws and the general handler logs it.
                 Dim Text As String = Me.QueryString.ToUpper.Replace("SELECT ", "")
-                Text = Text.Substring(0, If(Regex.IsMatch(Text, "\bFROM\b"), Regex.Match(Text, "\bFROM\b").Index, -1))
+                Dim FromWord As Match = Regex.Match(Text, "\bFROM\b")
+                Text = Text.Substring(0, If(FromWord.Success, FromWord.Index, -1))
                 Dim f As String() = Split(Text, ",")
                 For Each item As String In f
                     ' Bracketed and dotted forms are compared against the uppercased field name.
