@@ -7,7 +7,7 @@ Imports Xunit
 ''' The calendar (UsrViewCalendar) on the sample database, logged on as Alex Reed, made as
 ''' CalendarTests makes it: zooming out of the work week and picking a view in the Views panel.
 ''' </summary>
-Public Class CalendarMendsTests
+Public Class CalendarScheduleViewTests
 
     Private Shared Sub WithCalendar(ByVal Mode As UsrViewCalendar.ScheduleMode, ByVal Body As Action(Of UsrViewCalendar, Janus.Windows.Schedule.Schedule))
         Dim App As Act.UI.ActApplication = GenericViewTests.LogOn()

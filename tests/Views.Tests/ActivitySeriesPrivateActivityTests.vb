@@ -6,7 +6,7 @@ Imports Xunit
 ''' The calendar's activity series window (frmActivitySeries), which the calendar's Open Series
 ''' opens for the selected activity, on the sample database logged on as Alex Reed.
 ''' </summary>
-Public Class CalendarMends3Tests
+Public Class ActivitySeriesPrivateActivityTests
 
     ''' <summary>
     ''' A private activity shows on the series timeline as "[P] Regarding"; moving it there saved

@@ -7,7 +7,7 @@ Imports Xunit
 ''' The calendar (UsrViewCalendar) on the sample database, logged on as Alex Reed, made as
 ''' CalendarTests makes it.
 ''' </summary>
-Public Class CalendarMends2Tests
+Public Class CalendarDoubleClickTests
 
     ''' <summary>
     ''' With creation by double-click on and creation by mouse drag off, a double-click on the

@@ -7,7 +7,7 @@ Imports Xunit
 ''' The calendar (UsrViewCalendar) and its activity series window (frmActivitySeries) on the
 ''' sample database, logged on as Alex Reed.
 ''' </summary>
-Public Class CalendarMends4Tests
+Public Class CalendarSeriesMoveAndColourTests
 
     ''' <summary>
     ''' An item moved on the series timeline saves its own activity: the window saved the item

@@ -7,7 +7,7 @@ Imports Xunit
 ''' The calendar (UsrViewCalendar) on the sample database, logged on as Alex Reed, made as
 ''' CalendarTests makes it.
 ''' </summary>
-Public Class CalendarMends5Tests
+Public Class CalendarFiltersPanelTests
 
     ''' <summary>
     ''' Select None in the Filters panel's menu turns its filters off, as Select All turns them
