@@ -3,10 +3,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 75, the built
-''' copy of the mend of usrViewGeneric.5).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.5).
 ''' </summary>
-Public Class GenericViewMends8Tests
+Public Class GenericViewAllDatesTests
 
     ''' <summary>
     ''' The contact list's date filter on Birth Date, which one contact fills in: All Dates lists every contact.

@@ -3,10 +3,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 77, mends of
-''' usrViewGeneric.4 and .9).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (usrViewGeneric.4
+''' and .9).
 ''' </summary>
-Public Class GenericViewMends10Tests
+Public Class GenericViewSortAndLookupTests
 
     ''' <summary>
     ''' A saved sort whose first level names a column no longer in the grid still restores its second level.

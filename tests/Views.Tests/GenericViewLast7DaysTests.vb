@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 71, the built
-''' copy of the mend of usrViewGeneric.42).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.42).
 ''' </summary>
-Public Class GenericViewMends4Tests
+Public Class GenericViewLast7DaysTests
 
     ''' <summary>
     ''' In the task view, away from UTC, "Today and Last 7 days" takes the same (universal) time basis as

@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 73, the built
-''' copy of the mend of usrViewGeneric.60).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.60).
 ''' </summary>
-Public Class GenericViewMends5Tests
+Public Class GenericViewClearedSelectionTests
 
     ''' <summary>
     ''' When the grid's selection is cleared, the "Selected" count shows 0, not the count of the selection before.

@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 73, the built
-''' copy of the mends of usrViewGeneric.72).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.72).
 ''' </summary>
-Public Class GenericViewMends7Tests
+Public Class GenericViewRecordManagerTests
 
     ''' <summary>
     ''' Mark Selected > Record Manager on six selected contacts shows its progress window before it asks for the

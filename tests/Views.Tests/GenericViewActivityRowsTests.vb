@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 71, the built
-''' copies of the mends of usrViewGeneric.35).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.35).
 ''' </summary>
-Public Class GenericViewMends3Tests
+Public Class GenericViewActivityRowsTests
 
     ''' <summary>
     ''' The view's activity rows (its in-memory activity loader) show each activity's start time as its start,

@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 77, the mends of
-''' usrViewGeneric.18 and .21).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (usrViewGeneric.18
+''' and .21).
 ''' </summary>
-Public Class GenericViewMends11Tests
+Public Class GenericViewMergeRowsAndOpportunityTabTests
 
     ''' <summary>
     ''' Collapsing duplicate rows (MergeRows) copies a value of the dropped row into the kept row where the kept row

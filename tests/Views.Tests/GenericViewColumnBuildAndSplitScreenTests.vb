@@ -3,10 +3,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 75, the built
-''' copy of the mend of usrViewGeneric.40).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.40).
 ''' </summary>
-Public Class GenericViewMends9Tests
+Public Class GenericViewColumnBuildAndSplitScreenTests
 
     ''' <summary>
     ''' The designer's column build (LayoutAddColumnsFieldDescriptors), which finds no field descriptors for the
@@ -36,7 +36,7 @@ Public Class GenericViewMends9Tests
 
     ''' <summary>
     ''' In ACT!'s split screen (host ACTnext), selecting a contact row while the host has no current contact makes
-    ''' that contact the current one (copy of the mend of usrViewGeneric.25).
+    ''' that contact the current one (copy of usrViewGeneric.25).
     ''' </summary>
     <Fact>
     Public Sub SelectingAContactWithNoCurrentContactMakesItCurrent()

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it.
 ''' </summary>
-Public Class GenericViewMends2Tests
+Public Class GenericViewVirtualModeTests
 
     ''' <summary>
     ''' An opportunity list in virtual mode, while the host has no current opportunity list yet, fetches all

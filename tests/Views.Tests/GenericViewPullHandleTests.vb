@@ -3,10 +3,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 77, the mend of
-''' usrViewGeneric.52).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it
+''' (usrViewGeneric.52).
 ''' </summary>
-Public Class GenericViewMends14Tests
+Public Class GenericViewPullHandleTests
 
     ''' <summary>
     ''' Dragging a pull handle of the split view sets the split cursor on the view; releasing it puts the default

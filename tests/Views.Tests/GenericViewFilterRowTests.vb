@@ -4,10 +4,10 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 73, the built
-''' copy of the mend of usrViewGeneric.68).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (the built
+''' copy of usrViewGeneric.68).
 ''' </summary>
-Public Class GenericViewMends6Tests
+Public Class GenericViewFilterRowTests
 
     ''' <summary>
     ''' In the group list, whose first column is the create date (a date field, as in ACT!), Filter Row gives the

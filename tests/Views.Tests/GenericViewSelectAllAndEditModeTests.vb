@@ -4,10 +4,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 77, the mends of
-''' usrViewGeneric.36, .39 and .43).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (usrViewGeneric.36,
+''' .39 and .43).
 ''' </summary>
-Public Class GenericViewMends13Tests
+Public Class GenericViewSelectAllAndEditModeTests
 
     Private Shared Function Invoke(ByVal View As usrViewGeneric, ByVal Name As String, ParamArray Args() As Object) As Object
         Return GetType(usrViewGeneric).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(View, Args)

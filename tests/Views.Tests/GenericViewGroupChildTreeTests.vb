@@ -3,10 +3,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it (issue 77, the mends of
-''' usrViewGeneric.22).
+''' The generic view (usrViewGeneric) on the sample database, as GenericViewTests makes it
+''' (usrViewGeneric.22).
 ''' </summary>
-Public Class GenericViewMends12Tests
+Public Class GenericViewGroupChildTreeTests
 
     ''' <summary>
     ''' A group list whose child tree is turned on (its rebinding then fails: group rows have no parent-company
