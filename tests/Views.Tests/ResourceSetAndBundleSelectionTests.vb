@@ -4,10 +4,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The views' selection dialogs after the mends of issue 77: the calendar's resource set builder and the bundle
+''' The views' selection dialogs: the calendar's resource set builder and the bundle
 ''' picker.
 ''' </summary>
-Public Class SelectDialogMends77Tests
+Public Class ResourceSetAndBundleSelectionTests
 
     ''' <summary>
     ''' Saving an edited resource set with "Room B" selected leaves "Room" disabled (a substring test on the joined

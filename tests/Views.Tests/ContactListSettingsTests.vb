@@ -9,7 +9,7 @@ Imports Xunit
 ''' The contact list's settings window (frmAboutContactList, made as the Impact plug-in's OpenAbout makes it), on the
 ''' sample database logged on as Alex Reed.
 ''' </summary>
-Public Class SettingsWindowMends2Tests
+Public Class ContactListSettingsTests
 
     ''' <summary>
     ''' Apply tells the listeners (the plug-in reloads its lists' preferences then) only after the settings are saved,

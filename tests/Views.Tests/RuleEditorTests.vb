@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' The calendar's colour-rule editor (frmRulesCVP), opened as UsrViewCalendar's OpenColorRules opens it.
 ''' </summary>
-Public Class RuleEditorMendsTests
+Public Class RuleEditorTests
 
     ''' <summary>
     ''' A "between 10 and 20" rule that is opened, renamed and saved keeps its second value.

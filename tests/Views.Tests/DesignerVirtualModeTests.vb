@@ -8,7 +8,7 @@ Imports Xunit
 ''' The view options dialog (frmDesigner) on the sample database's contacts, over a view whose
 ''' preferences hold no virtual mode yet.
 ''' </summary>
-Public Class DesignerMendsTests
+Public Class DesignerVirtualModeTests
 
     ''' <summary>
     ''' With no virtual mode saved, the dialog shows the view's default (0, Automatic) and saving

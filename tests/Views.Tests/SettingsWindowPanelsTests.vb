@@ -9,7 +9,7 @@ Imports Xunit
 ''' The settings window (frmAboutImpact, made with the constructor the Impact plug-in calls) and the panels it opens,
 ''' on the sample database logged on as Alex Reed.
 ''' </summary>
-Public Class SettingsWindowMendsTests
+Public Class SettingsWindowPanelsTests
 
     Private Shared Function Folder() As String
         Return Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\"

@@ -4,9 +4,9 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The views' dialogs after the mends of issue 77: the next-number picker and the calendar's filter dialog.
+''' The views' dialogs: the next-number picker and the calendar's filter dialog.
 ''' </summary>
-Public Class DialogMends77Tests
+Public Class NextNumberAndCalendarFilterDialogTests
 
     ''' <summary>
     ''' In the next-number picker opened with no current opportunity, the default "&lt;&lt;Company&gt;&gt;" row,

@@ -4,9 +4,9 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The views' dialogs after the mends of issue 75: the calendar's resource set builder and the memory settings window.
+''' The views' dialogs: the calendar's resource set builder and the memory settings window.
 ''' </summary>
-Public Class DialogMends75Tests
+Public Class ResourceSetMemoryAndRuleDialogTests
 
     ''' <summary>
     ''' Save on a new resource set with nothing selected, where the database has no resources, asks for an item and

@@ -9,7 +9,7 @@ Imports Xunit
 ''' The settings window (frmAboutImpact, made as the Impact plug-in makes it) and the view options dialog (frmDesigner),
 ''' on the sample database logged on as Alex Reed.
 ''' </summary>
-Public Class SettingsWindowMends3Tests
+Public Class SettingsReportModeAndScrollBarsTests
 
     ''' <summary>
     ''' A report run mode saved as "no parameters" (InternalRun) shows as that mode, and Apply keeps it.
