@@ -6,9 +6,9 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The opportunity list (UsrViewOpportunityList, as OpportunityListFilterTests makes it) after the mends of issue 73.
+''' The opportunity list (UsrViewOpportunityList, as OpportunityListFilterTests makes it).
 ''' </summary>
-Public Class OpportunityListMendsTests
+Public Class OpportunityListDateRangeTests
 
     ''' <summary>
     ''' Next Month in the Dates panel lists an opportunity due on the last day of next month (the range ran from a day
@@ -17,7 +17,7 @@ Public Class OpportunityListMendsTests
     <Fact>
     Public Sub NextMonthListsTheLastDayOfNextMonth()
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListMendsTests).Assembly.Location), "sample.xml"), File)
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListDateRangeTests).Assembly.Location), "sample.xml"), File)
         Dim App As New Act.UI.ActApplication
         App.Show()
         App.Logon(File, "Alex Reed", "")

@@ -5,9 +5,9 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The mended small Views forms and the task list (issue 69).
+''' The small Views forms and the task list.
 ''' </summary>
-Public Class TaskListMendsTests
+Public Class AlertsAndScheduleMultipleTests
 
     ''' <summary>
     ''' The alerts window (frmAlertEdit) lists the alerts of the reports' properties file, which also holds the reports;

@@ -8,7 +8,7 @@ Imports Xunit
 ''' The component control (usrComponentControlGeneric) hosting the contact view, on the sample database logged on
 ''' as Alex Reed.
 ''' </summary>
-Public Class ComponentControlMendsTests
+Public Class ComponentControlTests
 
     ''' <summary>
     ''' The inner view is built on the first paint only; every later paint built and added one more.

@@ -3,9 +3,9 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' Issue 75, the mends of the task list's files and of the update-opportunities dialog.
+''' The update-opportunities dialog.
 ''' </summary>
-Public Class TaskListMends3Tests
+Public Class UpdateOpportunitiesStagesTests
 
     ''' <summary>
     ''' With no opportunity at a stage, the sales process has no stages: the dialog still opens, lists

@@ -4,10 +4,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The history and note windows of the Views (issue 71's mends of frmRecordHistory, frmRecordHistoryExtended and
+''' The history and note windows of the Views (frmRecordHistory, frmRecordHistoryExtended and
 ''' frmRecordNote), on the sample database logged on as Alex Reed.
 ''' </summary>
-Public Class HistoryNoteMendsTests
+Public Class HistoryNoteTests
 
     Private Shared Function NewPreferences(ByVal Fw As Act.Framework.ActFramework) As Gallanex.Common.Classes.Preferences_Impact
         Return New Gallanex.Common.Classes.Preferences_Impact(Path.Combine(Path.GetTempPath(), "views-" & Guid.NewGuid().ToString("N")) & "\", Fw.SupplementalFileManager.Workgroup.Path.ToString)

@@ -3,9 +3,9 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' The list grids after the mends of issue 75.
+''' The list grids.
 ''' </summary>
-Public Class ListSettingsMends75Tests
+Public Class SubEntityGridTests
 
     ''' <summary>
     ''' In the sub-entity grid (usrGridExSubEntity), a left click on the first row while several other rows are selected

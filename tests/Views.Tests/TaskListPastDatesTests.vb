@@ -5,9 +5,9 @@ Imports Gallanex.Common.Utilities
 Imports Xunit
 
 ''' <summary>
-''' The task list (UsrViewTaskList) as TaskListTests makes it (issue 73, the mends of the task list's files).
+''' The task list (UsrViewTaskList) as TaskListTests makes it.
 ''' </summary>
-Public Class TaskListMends2Tests
+Public Class TaskListPastDatesTests
 
     ''' <summary>
     ''' With "Past" chosen in its date ranges, the list shows an open activity of yesterday morning.
@@ -17,7 +17,7 @@ Public Class TaskListMends2Tests
         ' The sample data, its open call of Alex Reed moved to yesterday at 9:00.
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
         Dim Yesterday As String = Date.Today.AddDays(-1).ToString("yyyy-MM-dd")
-        Dim Data As String = IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(TaskListMends2Tests).Assembly.Location), "sample.xml")) _
+        Dim Data As String = IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(TaskListPastDatesTests).Assembly.Location), "sample.xml")) _
             .Replace("<StartTime>2020-03-02T09:00:00</StartTime><EndTime>2020-03-02T09:30:00</EndTime>", "<StartTime>" & Yesterday & "T09:00:00</StartTime><EndTime>" & Yesterday & "T09:30:00</EndTime>")
         Assert.Contains(Yesterday & "T09:00:00", Data)
         IO.File.WriteAllText(File, Data)

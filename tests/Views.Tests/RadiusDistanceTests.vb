@@ -7,7 +7,7 @@ Imports Xunit
 ''' The radius panel (usrNavLookupRadius) made as RadiusLookupTests makes it, with two more postal codes: one
 ''' nine miles from the current contact and one far off at the same latitude.
 ''' </summary>
-Public Class RadiusMendsTests
+Public Class RadiusDistanceTests
 
     ''' <summary>
     ''' The box reaches the slider's 10 miles: it reached 0.1 degree (about 7 miles) whatever the unit, so Chatham

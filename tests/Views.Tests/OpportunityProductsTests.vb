@@ -5,10 +5,10 @@ Imports Gallanex.Common.Views
 Imports Xunit
 
 ''' <summary>
-''' Issue 77's mends of the view controls on the sample database: the opportunity's line items
+''' The view controls on the sample database: the opportunity's line items
 ''' (usrOpportunityProducts).
 ''' </summary>
-Public Class ControlMends77Tests
+Public Class OpportunityProductsTests
 
     ''' <summary>
     ''' Move Down on the last line item leaves its position as it is (it became the line count plus one).
