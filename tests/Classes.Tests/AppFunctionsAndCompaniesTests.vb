@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of ACTAPPFunctions and Companies (the built 006 copies), with the host logged on to a working
+''' ACTAPPFunctions and Companies (the built 006 copies), with the host logged on to a working
 ''' copy of the sample database.
 ''' </summary>
-Public Class AppFunctionsAndCompaniesMends91Tests
+Public Class AppFunctionsAndCompaniesTests
 
     Private Shared Function SampleCopy() As String
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

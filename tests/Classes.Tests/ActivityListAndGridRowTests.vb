@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 95's mends of the activity lists and the activity grid rows (Activities), over the sample database.
+''' The activity lists and the activity grid rows (Activities), over the sample database.
 ''' The grid is made by its type name and passed by reflection: the test project does not reference Janus.
 ''' </summary>
-Public Class ActivitiesMends95Tests
+Public Class ActivityListAndGridRowTests
 
     ''' <summary>Logs on to a working copy of the sample data, as the host does.</summary>
     Private Shared Function LogOn() As Act.Framework.ActFramework

@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of Contacts (the built 006 copies), with the host logged on to the sample
+''' Contacts (the built 006 copies), with the host logged on to the sample
 ''' database: a deleted contact's records restored from the tables its backup file holds.
 ''' </summary>
-Public Class ContactsAndUsersMends87Tests
+Public Class ContactsAndUsersTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

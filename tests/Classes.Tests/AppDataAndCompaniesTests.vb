@@ -3,9 +3,9 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of ACTData and Companies (the built 006 copies), with the host logged on to the sample database.
+''' ACTData and Companies (the built 006 copies), with the host logged on to the sample database.
 ''' </summary>
-Public Class AppDataAndCompaniesMends87Tests
+Public Class AppDataAndCompaniesTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -3,11 +3,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of the stored preferences (Preferences_Memory and Preferences_Impact, the
+''' The stored preferences (Preferences_Memory and Preferences_Impact, the
 ''' built 006 copies), each over a fresh preference folder.
 ''' </summary>
 <Collection("preference folders")>
-Public Class PreferencesAndEntityFormsMends97Tests
+Public Class PreferencesAndEntityFormsTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "classes-" & Guid.NewGuid().ToString("N"))

@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of the activity classes, each through the built code as the calendar, the task list
+''' The activity classes, each through the built code as the calendar, the task list
 ''' and the document merge call it, on the sample database logged on as Alex Reed.
 ''' </summary>
-Public Class ActivitiesAttachmentsMends87Tests
+Public Class ActivitiesAttachmentsTests
 
     ''' <summary>Logs on to a working copy of the sample data, each given text (old, new, ...) replaced first.</summary>
     Private Shared Function LogOn(ByVal ParamArray Replacements() As String) As Act.Framework.ActFramework

@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of Groups (the built 007/008 copies), with the host logged on to the sample
+''' Groups (the built 007/008 copies), with the host logged on to the sample
 ''' database: a reverse group lookup and a group's currency value shown.
 ''' </summary>
-Public Class GroupsNotesAndHistoriesMends89Tests
+Public Class GroupsNotesAndHistoriesTests
 
     ''' <summary>Logs on to a working copy of the sample data, each given text (old, new, ...) replaced first.</summary>
     Private Shared Function LogOn(ByVal ParamArray Replacements() As String) As Act.Framework.ActFramework

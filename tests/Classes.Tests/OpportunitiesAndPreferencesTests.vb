@@ -4,13 +4,13 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 93's mends of Opportunities (the built 008 copies) and of the stored preferences (Preferences_View and
+''' Opportunities (the built 008 copies) and the stored preferences (Preferences_View and
 ''' Preferences_Impact, the built 006 and 008 copies): the opportunities with the host logged on to the sample
 ''' database, the preferences each over a fresh preference folder (whose Windows paths need Mono's path mapping,
 ''' MONO_IOMAP=all, as build.sh runs the tests).
 ''' </summary>
 <Collection("preference folders")>
-Public Class OpportunitiesAndPreferencesMends93Tests
+Public Class OpportunitiesAndPreferencesTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "classes-" & Guid.NewGuid().ToString("N"))

@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of Groups (the built 007 copy), with the host logged on to the sample
-''' database, and of the recurring activity edit form (the built 006 copy).
+''' Groups (the built 007 copy), with the host logged on to the sample
+''' database, and the recurring activity edit form (the built 006 copy).
 ''' </summary>
-Public Class GroupsNotesAndFormsMends97Tests
+Public Class GroupsNotesAndFormsTests
 
     ''' <summary>Logs on to a working copy of the sample data, each given text (old, new, ...) replaced first.</summary>
     Private Shared Function LogOn(ByVal ParamArray Replacements() As String) As Act.Framework.ActFramework

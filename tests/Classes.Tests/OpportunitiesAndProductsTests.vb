@@ -4,9 +4,9 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of Opportunities (the built 008 copies), with the host logged on to the sample database.
+''' Opportunities (the built 008 copies), with the host logged on to the sample database.
 ''' </summary>
-Public Class OpportunitiesAndProductsMends89Tests
+Public Class OpportunitiesAndProductsTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of the activity lists and the scheduling of activities (Activities), over the sample
+''' The activity lists and the scheduling of activities (Activities), over the sample
 ''' database.
 ''' </summary>
-Public Class ActivitiesCoreMends87Tests
+Public Class ActivitiesCoreTests
 
     ''' <summary>Logs on to a working copy of the sample data, as the host does.</summary>
     Private Shared Function LogOn() As Act.Framework.ActFramework

@@ -3,9 +3,9 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 95's mends of ACTAPPFunctions and Contacts (the built 006 copies), with the host logged on to the sample database.
+''' ACTAPPFunctions and Contacts (the built 006 copies), with the host logged on to the sample database.
 ''' </summary>
-Public Class AppDataAndAttachedToMends95Tests
+Public Class AppDataAndAttachedToTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -3,9 +3,9 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of Opportunities (the built 008 copies), with the host logged on to the sample database.
+''' Opportunities (the built 008 copies), with the host logged on to the sample database.
 ''' </summary>
-Public Class OpportunitiesMathAndUsersMends97Tests
+Public Class OpportunitiesMathAndUsersTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -3,11 +3,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 85's mends of the math formulas (Math), the geocoding address (GeoCode) and the shared view
+''' The math formulas (Math), the geocoding address (GeoCode) and the shared view
 ''' preferences (Preferences_View), with the host logged on to the sample database.
 ''' </summary>
 <Collection("preference folders")>
-Public Class MathAndPreferencesMends85Tests
+Public Class MathAndPreferencesTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "classes-" & Guid.NewGuid().ToString("N"))

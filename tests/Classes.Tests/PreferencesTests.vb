@@ -4,11 +4,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of the stored preferences (Preferences_Impact, Preferences_Memory and
+''' The stored preferences (Preferences_Impact, Preferences_Memory and
 ''' Preferences_Calendar, the built 006 copies), each over a fresh preference folder.
 ''' </summary>
 <Collection("preference folders")>
-Public Class PreferencesMends89Tests
+Public Class PreferencesTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "classes-" & Guid.NewGuid().ToString("N"))

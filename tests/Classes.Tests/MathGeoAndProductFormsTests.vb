@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of the math formulas (Math, the built 006 copy) and the custom table schema
+''' The math formulas (Math, the built 006 copy) and the custom table schema
 ''' (DataSchema, the built 008 copy), with the host logged on to the sample database.
 ''' </summary>
-Public Class MathGeoAndProductFormsMends89Tests
+Public Class MathGeoAndProductFormsTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
