@@ -6,10 +6,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of CustomSubEntity (the built 006 copy), with the host logged on to a working copy of the
+''' CustomSubEntity (the built 006 copy), with the host logged on to a working copy of the
 ''' sample database.
 ''' </summary>
-Public Class CustomSubEntityMends97Tests
+Public Class CustomSubEntityTemplateDescriptionAndNewRecordTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

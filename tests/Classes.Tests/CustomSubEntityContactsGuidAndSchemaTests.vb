@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 93's mends of CustomSubEntity (the built 006 copy) and DataSchema (008), with the host
+''' CustomSubEntity (the built 006 copy) and DataSchema (008), with the host
 ''' logged on to the sample database where contacts or a table are needed.
 ''' </summary>
-Public Class CustomSubEntityMends93Tests
+Public Class CustomSubEntityContactsGuidAndSchemaTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

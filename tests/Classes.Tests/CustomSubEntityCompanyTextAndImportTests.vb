@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of CustomSubEntity (the built 006 copy), with the host logged on to the sample
+''' CustomSubEntity (the built 006 copy), with the host logged on to the sample
 ''' database where a table is needed.
 ''' </summary>
-Public Class CustomSubEntityMends89Tests
+Public Class CustomSubEntityCompanyTextAndImportTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
