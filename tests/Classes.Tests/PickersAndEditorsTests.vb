@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 95's mends of the pickers and panels: the date-time picker (the built 008 copy of
+''' The pickers and panels: the date-time picker (the built 008 copy of
 ''' usrDateTimePicker) and the URL panel (the built 005 copy of usrPanelUrlGallanex).
 ''' </summary>
-Public Class PickersAndEditorsMends95Tests
+Public Class PickersAndEditorsTests
 
     Private Shared Function Member(ByVal Owner As Object, ByVal Name As String) As Object
         Return Owner.GetType().GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Owner, Nothing)

@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of the editors and bars: the QuickBooks mapping editor (008) and the record
+''' The editors and bars: the QuickBooks mapping editor (008) and the record
 ''' navigation bar (the built 007 copy of usrPanelNavBar).
 ''' </summary>
-Public Class WebControlsPickersAndEditorsMends97Tests
+Public Class MappingEditorAndNavigationBarTests
 
     Private Shared Function Member(ByVal Owner As Object, ByVal Name As String) As Object
         Return Owner.GetType().GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Owner, Nothing)

@@ -2,10 +2,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 93's mends of the web field controls (CustomControlsWeb), each used as a page or a layout copy uses it.
+''' The web field controls (CustomControlsWeb), each used as a page or a layout copy uses it.
 ''' The controls are made by their type names and used late-bound: the test project does not reference System.Web.
 ''' </summary>
-Public Class WebControlsMends93Tests
+Public Class WebPictureLabelRichTextAndTabPageTests
 
     Private Shared Function NewWebControl(ByVal Name As String) As Object
         Return Activator.CreateInstance(GetType(CustomSubEntity).Assembly.GetType("Gallanex.Common.Classes.CustomControlsWeb." & Name, True))

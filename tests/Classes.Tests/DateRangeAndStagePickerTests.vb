@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the date range control (usrDateTimeRange) and the value picker (frmSelectValue), with the
+''' The date range control (usrDateTimeRange) and the value picker (frmSelectValue), with the
 ''' host logged on to a working copy of the sample data.
 ''' </summary>
-Public Class DateRangeAndStagePickerMends91Tests
+Public Class DateRangeAndStagePickerTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the label and web browser controls: LabelGallanex (the built 005 copy in
+''' The label and web browser controls: LabelGallanex (the built 005 copy in
 ''' CustomControls.2.vb) and WebBrowserGallanex (the built 008 copy).
 ''' </summary>
-Public Class LabelAndBrowserControlsMends91Tests
+Public Class LabelAndBrowserControlsTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

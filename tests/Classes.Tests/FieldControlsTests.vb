@@ -7,10 +7,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 95's mends of the field controls (CustomControls): the link label, the group box's clear button, the total
+''' The field controls (CustomControls): the link label, the group box's clear button, the total
 ''' panel and the ACTSecurity editor, each used as a form or the designer uses it.
 ''' </summary>
-Public Class FieldControlsMends95Tests
+Public Class FieldControlsTests
 
     ''' <summary>A field control whose ACTPropertyName was never given a value.</summary>
     Private Class UnnamedField

@@ -6,10 +6,10 @@ Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Classes.CustomControls
 
 ''' <summary>
-''' Issue 95's mends of the buttons, combo boxes and pickers (CustomControls), each used as a form, a binding or the
+''' The buttons, combo boxes and pickers (CustomControls), each used as a form, a binding or the
 ''' form designer's property grid uses it.
 ''' </summary>
-Public Class ButtonsCombosAndPickersMends95Tests
+Public Class ButtonsCombosAndPickersTests
 
     ''' <summary>
     ''' A colour loaded into the colour button through ValueColor (as the binding loads a stored colour) is the colour the

@@ -4,9 +4,9 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of the field controls (CustomControls), each used as an edit form uses it.
+''' The field controls (CustomControls), each used as an edit form uses it.
 ''' </summary>
-Public Class FieldControlsMends87Tests
+Public Class ColorButtonAndMultiSelectComboTests
 
     ''' <summary>A click on the colour button stores the colour it shows.</summary>
     <Fact>

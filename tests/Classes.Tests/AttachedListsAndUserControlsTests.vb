@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the attached lists and user controls part: the tab control picker of the designer's property
+''' The attached lists and user controls part: the tab control picker of the designer's property
 ''' grid (CustomControls) and the web users drop-down (CustomControlsWeb), each used as the designer or a web layout
 ''' uses it.
 ''' </summary>
-Public Class AttachedListsAndUserControlsMends91Tests
+Public Class AttachedListsAndUserControlsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -3,8 +3,8 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports Gallanex.Common.Classes
 
-''' <summary>Issue 85: the built text and picker field controls.</summary>
-Public Class TextAndPickerControlsMends85Tests
+''' <summary>The built text and picker field controls.</summary>
+Public Class TextAndPickerControlsTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -6,10 +6,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 85's mends of the combo boxes, drop-down lists and tab control (CustomControls), each used as an
+''' The combo boxes, drop-down lists and tab control (CustomControls), each used as an
 ''' edit form or layout uses it.
 ''' </summary>
-Public Class ComboAndListControlsMends85Tests
+Public Class ComboAndListControlsTests
 
     ''' <summary>A value given to the drop-down list (MaxLength left at 0, no limit) selects its item.</summary>
     <Fact>

@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 83's mends of the layout components (Gallanex.Common.Components), each placed as a layout places
+''' The layout components (Gallanex.Common.Components), each placed as a layout places
 ''' it, with the host logged on to the sample database.
 ''' </summary>
-Public Class ComponentsMends83Tests
+Public Class ComponentsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

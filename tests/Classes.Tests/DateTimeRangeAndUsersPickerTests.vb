@@ -6,8 +6,8 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports Gallanex.Common.Classes
 
-''' <summary>Issue 87: the date-time range picker of the activity form and the users picker.</summary>
-Public Class ProductsItemAndPanelsMends87Tests
+''' <summary>The date-time range picker of the activity form and the users picker.</summary>
+Public Class DateTimeRangeAndUsersPickerTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -6,10 +6,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 87's mends of the attach-to boxes (CustomControls.AttachedTo), placed on a record of a custom table
+''' The attach-to boxes (CustomControls.AttachedTo), placed on a record of a custom table
 ''' as an edit form places them, with the host logged on to the sample database.
 ''' </summary>
-Public Class AttachedToAndBaseControlMends87Tests
+Public Class AttachedToAndBaseControlTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -1,8 +1,8 @@
 Imports Xunit
 Imports Gallanex.Common.Classes
 
-''' <summary>Issue 89: the text and picker controls.</summary>
-Public Class TextControlsMends89Tests
+''' <summary>The tab indicators (TabIndicators) and the number box (TextBoxNumericGallanex).</summary>
+Public Class TabIndicatorsAndNumberBoxTests
 
     ''' <summary>Switching on the indicator of a tab that has no row yet adds the row, switched on.</summary>
     <Fact>

@@ -3,10 +3,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the colour button (CustomControls) and the web drop-down list (CustomControlsWeb),
+''' The colour button (CustomControls) and the web drop-down list (CustomControlsWeb),
 ''' each used as a form or layout uses it.
 ''' </summary>
-Public Class ColorAndWebControlsMends91Tests
+Public Class ColorAndWebControlsTests
 
     ''' <summary>
     ''' A colour chosen in the colour button's picker, with no click after it, is the value the bound field gets.
