@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 97's mends of the record forms: the custom table record form (frmSubEntityItemEditGallanex) opened on
+''' The record forms: the custom table record form (frmSubEntityItemEditGallanex) opened on
 ''' the custom table PROJECTS, and the opportunity product form (frmSubEntityItemEditGallanexProducts) opened on
 ''' the sample opportunity's product line, each with a layout file of one text box.
 ''' </summary>
-Public Class SubEntityItemFormsMends97Tests
+Public Class SubEntityItemAndProductFormsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the wizards (wzdAdjustForm, wzdCode), with the host logged on to a working copy of the
+''' The wizards (wzdAdjustForm, wzdCode), with the host logged on to a working copy of the
 ''' sample data.
 ''' </summary>
-Public Class WizardsMends91Tests
+Public Class WizardsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

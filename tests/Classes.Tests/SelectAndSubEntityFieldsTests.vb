@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 85's mends of the custom-table pickers (frmSelectEntityAndSubItem, frmSelectEntityAndSubItemBatch) and the
+''' The custom-table pickers (frmSelectEntityAndSubItem, frmSelectEntityAndSubItemBatch) and the
 ''' field dialogs (frmSubEntityFieldsGallanex, frmSubEntityFieldsSecurityGallanex), with the host logged on to the sample
 ''' database and a custom table PROJECTS.
 ''' </summary>
-Public Class SelectAndSubEntityFieldsMends85Tests
+Public Class SelectAndSubEntityFieldsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
@@ -22,7 +22,7 @@ Public Class SelectAndSubEntityFieldsMends85Tests
     End Function
 
     Private Shared Function NewPreferences(ByVal App As Act.UI.ActApplication) As Preferences_Impact
-        Dim Folder As String = Path.Combine(Path.GetTempPath(), "mends85-" & Guid.NewGuid().ToString("N")) & "\"
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "subentityfields-" & Guid.NewGuid().ToString("N")) & "\"
         Return New Preferences_Impact(Folder, App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString)
     End Function
 

@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 93's mends of the welcome wizard (frmWelcomeWizard), the invitation status list (usrAppointmentInvitationStatus)
+''' The welcome wizard (frmWelcomeWizard), the invitation status list (usrAppointmentInvitationStatus)
 ''' and the extended activity form (frmSubEntityItemEditGallanexActivities), with the host logged on to a working copy
 ''' of the sample data.
 ''' </summary>
-Public Class PickersAndFormsMends93Tests
+Public Class PickersAndFormsTests
 
     ''' <summary>The sample meeting (organised by Alex Reed).</summary>
     Private Shared ReadOnly MeetingId As New Guid("00000000-0000-0000-0006-000000000002")

@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 85's mends of the extended activity edit form (frmSubEntityItemEditGallanexActivities), opened over a
+''' The extended activity edit form (frmSubEntityItemEditGallanexActivities), opened over a
 ''' sample meeting as Activities.EditActivityExtended opens it: its record of a custom table in a binding source,
 ''' the host's preferences, and a layout file holding one text box of the table's field.
 ''' </summary>
-Public Class SubEntityItemEditMends85Tests
+Public Class SubEntityItemEditTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

@@ -5,11 +5,11 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 91's mends of the custom-table record editors: the record form (frmSubEntityItemEditGallanex) and the
+''' The custom-table record editors: the record form (frmSubEntityItemEditGallanex) and the
 ''' details panel (usrSubEntityItemEditGallanex), opened on the custom table PROJECTS (one record, ParentEntityName
 ''' "P-100") with layout files of one text box of that field.
 ''' </summary>
-Public Class SubEntityItemFormsMends91Tests
+Public Class SubEntityItemFormAndPanelTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

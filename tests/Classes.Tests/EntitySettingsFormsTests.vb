@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 85's mends of the settings export, replace and new-contact dialogs of Classes, as the built
+''' The settings export, replace and new-contact dialogs of Classes, as the built
 ''' program opens them, with the host logged on to a working copy of the sample data.
 ''' </summary>
-Public Class EntitySettingsFormsMends85Tests
+Public Class EntitySettingsFormsTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

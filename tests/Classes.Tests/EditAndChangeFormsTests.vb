@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of the edit and bulk-change forms (frmActivityChange, frmHistoryChange),
+''' The edit and bulk-change forms (frmActivityChange, frmHistoryChange),
 ''' over a working copy of the sample data.
 ''' </summary>
-Public Class EditAndChangeFormsMends89Tests
+Public Class EditAndChangeFormsTests
 
     ''' <summary>Logs the host on to a working copy of the sample data.</summary>
     Private Shared Function LogOn() As Act.UI.ActApplication

@@ -4,10 +4,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 89's mends of the activity alarm toast (ToastFormActivity) and of docking and rolling up a
+''' The activity alarm toast (ToastFormActivity) and docking and rolling up a
 ''' note (FormHelpers).
 ''' </summary>
-Public Class EntityFormsAndToastMends89Tests
+Public Class EntityFormsAndToastTests
 
     Private Shared Function LogOn() As Act.Framework.ActFramework
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")

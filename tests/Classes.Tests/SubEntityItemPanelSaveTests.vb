@@ -5,10 +5,10 @@ Imports Xunit
 Imports Gallanex.Common.Classes
 
 ''' <summary>
-''' Issue 99's mends of the custom-table details panel (usrSubEntityItemEditGallanex), opened on the custom table
+''' The custom-table details panel (usrSubEntityItemEditGallanex), opened on the custom table
 ''' PROJECTS with a layout file of no fields.
 ''' </summary>
-Public Class ClassesAndDataMends99Tests
+Public Class SubEntityItemPanelSaveTests
 
     Private Shared Function LogOn() As Act.UI.ActApplication
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
