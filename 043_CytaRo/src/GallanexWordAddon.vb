@@ -1,58 +1,58 @@
 Option Explicit On
-Imports ObroVik.WD
-Imports ObroVik.MSO
+Imports AddinExpress.WD
+Imports AddinExpress.MSO
 <System.Runtime.InteropServices.ProgId("CytaRo.AddinModule")> _
 <System.Runtime.InteropServices.Guid("5566A5C8-B72B-481F-9EB6-DFAD9A35FA58")> _
 Public Class GallanexWordAddon
 #Region " AddinDesigner "
-    Inherits ObroVik.MSO.ADXAddinModule
-    Friend WithEvents AdxRibbonTab1 As ObroVik.MSO.ADXRibbonTab
-    Friend WithEvents AdxRibbonGroup1 As ObroVik.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonButton1 As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents AdxRibbonButton4 As ObroVik.MSO.ADXRibbonButton
+    Inherits AddinExpress.MSO.ADXAddinModule
+    Friend WithEvents AdxRibbonTab1 As AddinExpress.MSO.ADXRibbonTab
+    Friend WithEvents AdxRibbonGroup1 As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonButton1 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxRibbonButton4 As AddinExpress.MSO.ADXRibbonButton
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents AdxWordTaskPanesManager1 As ObroVik.WD.ADXWordTaskPanesManager
-    Friend WithEvents pnlpaneDesigner As ObroVik.WD.ADXWordTaskPanesCollectionItem
+    Friend WithEvents AdxWordTaskPanesManager1 As AddinExpress.WD.ADXWordTaskPanesManager
+    Friend WithEvents pnlpaneDesigner As AddinExpress.WD.ADXWordTaskPanesCollectionItem
     Friend WithEvents ImageListLrg As System.Windows.Forms.ImageList
-    Friend WithEvents CytaRo1 As ObroVik.MSO.ADXMainMenu
-    Friend WithEvents AdxCommandBarButton1 As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxCommandBarButton2 As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents CytaRoPopup As ObroVik.MSO.ADXCommandBarPopup
-    Friend WithEvents adxOutlookEvents As ObroVik.MSO.ADXOutlookAppEvents
-    Friend WithEvents AdxCommandBar1 As ObroVik.MSO.ADXCommandBar
-    Friend WithEvents AdxAdxCmdopenDatabase As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxCmdAttachtoOpportunity As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxCmdABoutOutlook As ObroVik.MSO.ADXCommandBarButton
+    Friend WithEvents CytaRo1 As AddinExpress.MSO.ADXMainMenu
+    Friend WithEvents AdxCommandBarButton1 As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxCommandBarButton2 As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents CytaRoPopup As AddinExpress.MSO.ADXCommandBarPopup
+    Friend WithEvents adxOutlookEvents As AddinExpress.MSO.ADXOutlookAppEvents
+    Friend WithEvents AdxCommandBar1 As AddinExpress.MSO.ADXCommandBar
+    Friend WithEvents AdxAdxCmdopenDatabase As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxCmdAttachtoOpportunity As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxCmdABoutOutlook As AddinExpress.MSO.ADXCommandBarButton
     Private components As System.ComponentModel.IContainer
     Private Declare Sub InitCommonControls Lib "comctl32.dll" ()
 
  Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GallanexWordAddon))
-        Me.AdxRibbonTab1 = New ObroVik.MSO.ADXRibbonTab(Me.components)
-        Me.AdxRibbonGroup1 = New ObroVik.MSO.ADXRibbonGroup(Me.components)
-        Me.AdxRibbonButton1 = New ObroVik.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonTab1 = New AddinExpress.MSO.ADXRibbonTab(Me.components)
+        Me.AdxRibbonGroup1 = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.AdxRibbonButton1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageListLrg = New System.Windows.Forms.ImageList(Me.components)
-        Me.AdxRibbonButton4 = New ObroVik.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButton4 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.AdxWordTaskPanesManager1 = New ObroVik.WD.ADXWordTaskPanesManager(Me.components)
-        Me.pnlpaneDesigner = New ObroVik.WD.ADXWordTaskPanesCollectionItem(Me.components)
-        Me.CytaRo1 = New ObroVik.MSO.ADXMainMenu(Me.components)
-        Me.CytaRoPopup = New ObroVik.MSO.ADXCommandBarPopup(Me.components)
-        Me.AdxCommandBarButton1 = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCommandBarButton2 = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.adxOutlookEvents = New ObroVik.MSO.ADXOutlookAppEvents(Me.components)
-        Me.AdxCommandBar1 = New ObroVik.MSO.ADXCommandBar(Me.components)
-        Me.AdxAdxCmdopenDatabase = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCmdAttachtoOpportunity = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCmdABoutOutlook = New ObroVik.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxWordTaskPanesManager1 = New AddinExpress.WD.ADXWordTaskPanesManager(Me.components)
+        Me.pnlpaneDesigner = New AddinExpress.WD.ADXWordTaskPanesCollectionItem(Me.components)
+        Me.CytaRo1 = New AddinExpress.MSO.ADXMainMenu(Me.components)
+        Me.CytaRoPopup = New AddinExpress.MSO.ADXCommandBarPopup(Me.components)
+        Me.AdxCommandBarButton1 = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCommandBarButton2 = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.adxOutlookEvents = New AddinExpress.MSO.ADXOutlookAppEvents(Me.components)
+        Me.AdxCommandBar1 = New AddinExpress.MSO.ADXCommandBar(Me.components)
+        Me.AdxAdxCmdopenDatabase = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCmdAttachtoOpportunity = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCmdABoutOutlook = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
         '
         'AdxRibbonTab1
         '
         Me.AdxRibbonTab1.Caption = "Gallanex ACT!"
         Me.AdxRibbonTab1.Controls.Add(Me.AdxRibbonGroup1)
         Me.AdxRibbonTab1.Id = "adxRibbonTab_9f624a4fa98e40a58d6353b8e57f3e22"
-        Me.AdxRibbonTab1.Ribbons = CType(1048579, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonTab1.Ribbons = CType(1048579, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonGroup1
         '
@@ -63,7 +63,7 @@ Public Class GallanexWordAddon
         Me.AdxRibbonGroup1.Image = 3
         Me.AdxRibbonGroup1.ImageList = Me.ImageList1
         Me.AdxRibbonGroup1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonGroup1.Ribbons = CType(1048579, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonGroup1.Ribbons = CType(1048579, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButton1
         '
@@ -72,8 +72,8 @@ Public Class GallanexWordAddon
         Me.AdxRibbonButton1.Image = 1
         Me.AdxRibbonButton1.ImageList = Me.ImageListLrg
         Me.AdxRibbonButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton1.Ribbons = CType(1048579, ObroVik.MSO.ADXRibbons)
-        Me.AdxRibbonButton1.Size = ObroVik.MSO.ADXRibbonXControlSize.ADXLarge
+        Me.AdxRibbonButton1.Ribbons = CType(1048579, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButton1.Size = AddinExpress.MSO.ADXRibbonXControlSize.ADXLarge
         '
         'ImageListLrg
         '
@@ -89,8 +89,8 @@ Public Class GallanexWordAddon
         Me.AdxRibbonButton4.Image = 0
         Me.AdxRibbonButton4.ImageList = Me.ImageListLrg
         Me.AdxRibbonButton4.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton4.Ribbons = CType(1048579, ObroVik.MSO.ADXRibbons)
-        Me.AdxRibbonButton4.Size = ObroVik.MSO.ADXRibbonXControlSize.ADXLarge
+        Me.AdxRibbonButton4.Ribbons = CType(1048579, AddinExpress.MSO.ADXRibbons)
+        Me.AdxRibbonButton4.Size = AddinExpress.MSO.ADXRibbonXControlSize.ADXLarge
         '
         'ImageList1
         '
@@ -105,16 +105,16 @@ Public Class GallanexWordAddon
         'AdxWordTaskPanesManager1
         '
         Me.AdxWordTaskPanesManager1.Items.Add(Me.pnlpaneDesigner)
-        Me.AdxWordTaskPanesManager1.VisualStyle = ObroVik.WD.ADXWordVisualStyle.RIBBON
+        Me.AdxWordTaskPanesManager1.VisualStyle = AddinExpress.WD.ADXWordVisualStyle.RIBBON
         Me.AdxWordTaskPanesManager1.SetOwner(Me)
         '
         'pnlpaneDesigner
         '
-        Me.pnlpaneDesigner.AllowedDropPositions = ObroVik.WD.ADXWordAllowedDropPositions.wdTaskPaneDockPositionLeft Or ObroVik.WD.ADXWordAllowedDropPositions.wdTaskPaneDockPositionRight
+        Me.pnlpaneDesigner.AllowedDropPositions = AddinExpress.WD.ADXWordAllowedDropPositions.wdTaskPaneDockPositionLeft Or AddinExpress.WD.ADXWordAllowedDropPositions.wdTaskPaneDockPositionRight
         Me.pnlpaneDesigner.AlwaysShowHeader = True
         Me.pnlpaneDesigner.CloseButton = True
         Me.pnlpaneDesigner.Enabled = False
-        Me.pnlpaneDesigner.Position = ObroVik.WD.ADXWordTaskPanePosition.wdTaskPaneDockPositionLeft
+        Me.pnlpaneDesigner.Position = AddinExpress.WD.ADXWordTaskPanePosition.wdTaskPaneDockPositionLeft
         Me.pnlpaneDesigner.TaskPaneClassName = "CytaRo.paneDesigner"
         Me.pnlpaneDesigner.UseOfficeThemeForBackground = True
         '
@@ -123,8 +123,8 @@ Public Class GallanexWordAddon
         Me.CytaRo1.CommandBarName = "Menu Bar"
         Me.CytaRo1.CommandBarTag = "5f4e53d3-62fe-4348-89c3-736421e030ab"
         Me.CytaRo1.Controls.Add(Me.CytaRoPopup)
-        Me.CytaRo1.SupportedApp = ObroVik.MSO.ADXOfficeHostApp.ohaWord
-        Me.CytaRo1.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaWord
+        Me.CytaRo1.SupportedApp = AddinExpress.MSO.ADXOfficeHostApp.ohaWord
+        Me.CytaRo1.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaWord
         Me.CytaRo1.UpdateCounter = 9
         '
         'CytaRoPopup
@@ -133,8 +133,8 @@ Public Class GallanexWordAddon
         Me.CytaRoPopup.Controls.Add(Me.AdxCommandBarButton1)
         Me.CytaRoPopup.Controls.Add(Me.AdxCommandBarButton2)
         Me.CytaRoPopup.ControlTag = "1e1a7249-3c63-4844-9af2-1017f207b118"
-        Me.CytaRoPopup.OlExplorerItemTypes = ObroVik.MSO.ADXOlExplorerItemTypes.oleiDefault
-        Me.CytaRoPopup.OlInspectorItemTypes = ObroVik.MSO.ADXOlInspectorItemTypes.oliiDefault
+        Me.CytaRoPopup.OlExplorerItemTypes = AddinExpress.MSO.ADXOlExplorerItemTypes.oleiDefault
+        Me.CytaRoPopup.OlInspectorItemTypes = AddinExpress.MSO.ADXOlInspectorItemTypes.oliiDefault
         Me.CytaRoPopup.UpdateCounter = 7
         '
         'AdxCommandBarButton1
@@ -144,7 +144,7 @@ Public Class GallanexWordAddon
         Me.AdxCommandBarButton1.Image = 4
         Me.AdxCommandBarButton1.ImageList = Me.ImageList1
         Me.AdxCommandBarButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxCommandBarButton1.Style = ObroVik.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndWrapCaption
+        Me.AdxCommandBarButton1.Style = AddinExpress.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndWrapCaption
         Me.AdxCommandBarButton1.UpdateCounter = 12
         '
         'AdxCommandBarButton2
@@ -154,7 +154,7 @@ Public Class GallanexWordAddon
         Me.AdxCommandBarButton2.Image = 0
         Me.AdxCommandBarButton2.ImageList = Me.ImageList1
         Me.AdxCommandBarButton2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxCommandBarButton2.Style = ObroVik.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
+        Me.AdxCommandBarButton2.Style = AddinExpress.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
         Me.AdxCommandBarButton2.UpdateCounter = 6
         '
         'AdxCommandBar1
@@ -165,7 +165,7 @@ Public Class GallanexWordAddon
         Me.AdxCommandBar1.Controls.Add(Me.AdxCmdAttachtoOpportunity)
         Me.AdxCommandBar1.Controls.Add(Me.AdxCmdABoutOutlook)
         Me.AdxCommandBar1.Description = "Word Toolbar"
-        Me.AdxCommandBar1.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaOutlook
+        Me.AdxCommandBar1.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaOutlook
         Me.AdxCommandBar1.UpdateCounter = 63
         Me.AdxCommandBar1.UseForRibbon = True
         '
@@ -184,7 +184,7 @@ Public Class GallanexWordAddon
         Me.AdxCmdAttachtoOpportunity.Image = 0
         Me.AdxCmdAttachtoOpportunity.ImageList = Me.ImageList1
         Me.AdxCmdAttachtoOpportunity.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.AdxCmdAttachtoOpportunity.Style = ObroVik.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
+        Me.AdxCmdAttachtoOpportunity.Style = AddinExpress.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
         Me.AdxCmdAttachtoOpportunity.TooltipText = "Attach to Opportunity"
         Me.AdxCmdAttachtoOpportunity.UpdateCounter = 46
         '
@@ -196,14 +196,14 @@ Public Class GallanexWordAddon
         Me.AdxCmdABoutOutlook.Image = 2
         Me.AdxCmdABoutOutlook.ImageList = Me.ImageList1
         Me.AdxCmdABoutOutlook.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.AdxCmdABoutOutlook.Style = ObroVik.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
+        Me.AdxCmdABoutOutlook.Style = AddinExpress.MSO.ADXMsoButtonStyle.adxMsoButtonIconAndCaption
         Me.AdxCmdABoutOutlook.TooltipText = "About Gallanex"
         Me.AdxCmdABoutOutlook.UpdateCounter = 38
         '
         'GallanexWordAddon
         '
         Me.AddinName = "CytaRo"
-        Me.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaWord
+        Me.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaWord
 
     End Sub
 
@@ -223,12 +223,12 @@ Public Class GallanexWordAddon
     ''' </summary>
     <System.Runtime.InteropServices.ComRegisterFunctionAttribute()> _
     Public Shared Sub AddinRegister(ByVal t As Type)
-        ObroVik.MSO.ADXAddinModule.ADXRegister(t)
+        AddinExpress.MSO.ADXAddinModule.ADXRegister(t)
     End Sub
 
     <System.Runtime.InteropServices.ComUnregisterFunctionAttribute()> _
     Public Shared Sub AddinUnregister(ByVal t As Type)
-        ObroVik.MSO.ADXAddinModule.ADXUnregister(t)
+        AddinExpress.MSO.ADXAddinModule.ADXUnregister(t)
     End Sub
 
     Public Overrides Sub UninstallControls()
@@ -264,7 +264,7 @@ Public Class GallanexWordAddon
     ''' </summary>
     Public Shared Shadows ReadOnly Property CurrentInstance() As GallanexWordAddon
         Get
-            Return CType(ObroVik.MSO.ADXAddinModule.CurrentInstance, GallanexWordAddon)
+            Return CType(AddinExpress.MSO.ADXAddinModule.CurrentInstance, GallanexWordAddon)
         End Get
     End Property
 
@@ -283,7 +283,7 @@ Public Class GallanexWordAddon
         End Get
     End Property
 
-    Private Sub AdxRibbonButton4_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButton4.OnClick
+    Private Sub AdxRibbonButton4_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButton4.OnClick
         Try
             Dim frm As frmAbout = New frmAbout()
             frm.ShowDialog()
@@ -296,7 +296,7 @@ Public Class GallanexWordAddon
     ''' The designer pane starts disabled, so the first click enables and shows it and the next
     ''' click disables it. Every other pane is disabled so only the designer can be active.
     ''' </summary>
-    Private Sub AdxRibbonButton1_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButton1.OnClick
+    Private Sub AdxRibbonButton1_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles AdxRibbonButton1.OnClick
         Try
             For Each pnl As ADXWordTaskPanesCollectionItem In AdxWordTaskPanesManager1.Items
                 If pnl.TaskPaneClassName = "CytaRo.paneDesigner" Then
@@ -311,7 +311,7 @@ Public Class GallanexWordAddon
         End Try
     End Sub
 
-    Private Sub AdxRibbonButton3_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean)
+    Private Sub AdxRibbonButton3_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean)
         Try
             For Each pnl As ADXWordTaskPanesCollectionItem In AdxWordTaskPanesManager1.Items
                 If pnl.TaskPaneClassName = "CytaRo.paneSelectBlock" Then
@@ -326,7 +326,7 @@ Public Class GallanexWordAddon
         End Try
     End Sub
 
-    Private Sub AdxRibbonButton2_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean)
+    Private Sub AdxRibbonButton2_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean)
         For Each pnl As ADXWordTaskPanesCollectionItem In AdxWordTaskPanesManager1.Items
             If pnl.TaskPaneClassName = "CytaRo.paneSelectList" Then
                 pnl.Enabled = True

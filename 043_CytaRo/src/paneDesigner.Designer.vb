@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class paneDesigner
-    Inherits ObroVik.WD.ADXWordTaskPane
+    Inherits AddinExpress.WD.ADXWordTaskPane
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

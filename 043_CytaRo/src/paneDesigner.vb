@@ -7,7 +7,7 @@ Imports Microsoft.Win32
 
 
 Public Class paneDesigner
-    Inherits ObroVik.WD.ADXWordTaskPane
+    Inherits AddinExpress.WD.ADXWordTaskPane
 #Region "variables"
     Private Preferences As PreferencesDataSet
 

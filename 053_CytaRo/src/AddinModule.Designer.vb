@@ -2,34 +2,34 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class AddinModule
-    Inherits ObroVik.MSO.ADXAddinModule
+    Inherits AddinExpress.MSO.ADXAddinModule
 
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents AdxRibbonButton1 As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents AdxToolBarGallanexWord As ObroVik.MSO.ADXCommandBar
-    Friend WithEvents cbToolBarSelectFields As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents cbToolbarAbout As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents adxWordEvents As ObroVik.MSO.ADXWordAppEvents
-    Friend WithEvents AdxCommandBarGallanexWord As ObroVik.MSO.ADXCommandBar
-    Friend WithEvents AdxCommandBarPopup2 As ObroVik.MSO.ADXCommandBarPopup
-    Friend WithEvents cbSelectFields As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents cbAbout As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxRibbonOfficeMenu1 As ObroVik.MSO.ADXRibbonOfficeMenu
-    Friend WithEvents rbnBtnABout As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents rbnBtnSelectFields As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents rnbAbout As ObroVik.MSO.ADXRibbonGroup
-    Friend WithEvents AdxRibbonTab1 As ObroVik.MSO.ADXRibbonTab
+    Friend WithEvents AdxRibbonButton1 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents AdxToolBarGallanexWord As AddinExpress.MSO.ADXCommandBar
+    Friend WithEvents cbToolBarSelectFields As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents cbToolbarAbout As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents adxWordEvents As AddinExpress.MSO.ADXWordAppEvents
+    Friend WithEvents AdxCommandBarGallanexWord As AddinExpress.MSO.ADXCommandBar
+    Friend WithEvents AdxCommandBarPopup2 As AddinExpress.MSO.ADXCommandBarPopup
+    Friend WithEvents cbSelectFields As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents cbAbout As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxRibbonOfficeMenu1 As AddinExpress.MSO.ADXRibbonOfficeMenu
+    Friend WithEvents rbnBtnABout As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents rbnBtnSelectFields As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents rnbAbout As AddinExpress.MSO.ADXRibbonGroup
+    Friend WithEvents AdxRibbonTab1 As AddinExpress.MSO.ADXRibbonTab
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents rbnBtnSelectTables As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents bToolBarSelectTables As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxCommandBarButton2 As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxRibbonButton2 As ObroVik.MSO.ADXRibbonButton
-    Friend WithEvents adxOutlookEvents As ObroVik.MSO.ADXOutlookAppEvents
-    Friend WithEvents AdxCommandBar1 As ObroVik.MSO.ADXCommandBar
-    Friend WithEvents AdxCmdAttachtoOpportunity As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxCmdABoutOutlook As ObroVik.MSO.ADXCommandBarButton
-    Friend WithEvents AdxAdxCmdopenDatabase As ObroVik.MSO.ADXCommandBarButton
+    Friend WithEvents rbnBtnSelectTables As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents bToolBarSelectTables As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxCommandBarButton2 As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxRibbonButton2 As AddinExpress.MSO.ADXRibbonButton
+    Friend WithEvents adxOutlookEvents As AddinExpress.MSO.ADXOutlookAppEvents
+    Friend WithEvents AdxCommandBar1 As AddinExpress.MSO.ADXCommandBar
+    Friend WithEvents AdxCmdAttachtoOpportunity As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxCmdABoutOutlook As AddinExpress.MSO.ADXCommandBarButton
+    Friend WithEvents AdxAdxCmdopenDatabase As AddinExpress.MSO.ADXCommandBarButton
     'NOTE: The following procedure is required by the Add-in Express
     'It can be modified using the Add-in Express Add-in Designer only
     'Do not modify it using the code editor
@@ -37,29 +37,29 @@ Partial Public Class AddinModule
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AddinModule))
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.AdxRibbonTab1 = New ObroVik.MSO.ADXRibbonTab(Me.components)
-        Me.rnbAbout = New ObroVik.MSO.ADXRibbonGroup(Me.components)
-        Me.rbnBtnSelectFields = New ObroVik.MSO.ADXRibbonButton(Me.components)
-        Me.rbnBtnSelectTables = New ObroVik.MSO.ADXRibbonButton(Me.components)
-        Me.rbnBtnABout = New ObroVik.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonOfficeMenu1 = New ObroVik.MSO.ADXRibbonOfficeMenu(Me.components)
-        Me.AdxRibbonButton1 = New ObroVik.MSO.ADXRibbonButton(Me.components)
-        Me.AdxRibbonButton2 = New ObroVik.MSO.ADXRibbonButton(Me.components)
-        Me.AdxToolBarGallanexWord = New ObroVik.MSO.ADXCommandBar(Me.components)
-        Me.cbToolBarSelectFields = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.bToolBarSelectTables = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.cbToolbarAbout = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.adxWordEvents = New ObroVik.MSO.ADXWordAppEvents(Me.components)
-        Me.AdxCommandBarGallanexWord = New ObroVik.MSO.ADXCommandBar(Me.components)
-        Me.AdxCommandBarPopup2 = New ObroVik.MSO.ADXCommandBarPopup(Me.components)
-        Me.cbSelectFields = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCommandBarButton2 = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.cbAbout = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.adxOutlookEvents = New ObroVik.MSO.ADXOutlookAppEvents(Me.components)
-        Me.AdxCommandBar1 = New ObroVik.MSO.ADXCommandBar(Me.components)
-        Me.AdxAdxCmdopenDatabase = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCmdAttachtoOpportunity = New ObroVik.MSO.ADXCommandBarButton(Me.components)
-        Me.AdxCmdABoutOutlook = New ObroVik.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxRibbonTab1 = New AddinExpress.MSO.ADXRibbonTab(Me.components)
+        Me.rnbAbout = New AddinExpress.MSO.ADXRibbonGroup(Me.components)
+        Me.rbnBtnSelectFields = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.rbnBtnSelectTables = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.rbnBtnABout = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonOfficeMenu1 = New AddinExpress.MSO.ADXRibbonOfficeMenu(Me.components)
+        Me.AdxRibbonButton1 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxRibbonButton2 = New AddinExpress.MSO.ADXRibbonButton(Me.components)
+        Me.AdxToolBarGallanexWord = New AddinExpress.MSO.ADXCommandBar(Me.components)
+        Me.cbToolBarSelectFields = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.bToolBarSelectTables = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.cbToolbarAbout = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.adxWordEvents = New AddinExpress.MSO.ADXWordAppEvents(Me.components)
+        Me.AdxCommandBarGallanexWord = New AddinExpress.MSO.ADXCommandBar(Me.components)
+        Me.AdxCommandBarPopup2 = New AddinExpress.MSO.ADXCommandBarPopup(Me.components)
+        Me.cbSelectFields = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCommandBarButton2 = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.cbAbout = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.adxOutlookEvents = New AddinExpress.MSO.ADXOutlookAppEvents(Me.components)
+        Me.AdxCommandBar1 = New AddinExpress.MSO.ADXCommandBar(Me.components)
+        Me.AdxAdxCmdopenDatabase = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCmdAttachtoOpportunity = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
+        Me.AdxCmdABoutOutlook = New AddinExpress.MSO.ADXCommandBarButton(Me.components)
         '
         'ImageList1
         '
@@ -75,7 +75,7 @@ Partial Public Class AddinModule
         Me.AdxRibbonTab1.Caption = "Gallanex ACT!"
         Me.AdxRibbonTab1.Controls.Add(Me.rnbAbout)
         Me.AdxRibbonTab1.Id = "adxRibbonTab_08936046c8d14367a010c7bdb931a8cd"
-        Me.AdxRibbonTab1.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonTab1.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         Me.AdxRibbonTab1.Shared = True
         '
         'rnbAbout
@@ -86,7 +86,7 @@ Partial Public Class AddinModule
         Me.rnbAbout.Controls.Add(Me.rbnBtnABout)
         Me.rnbAbout.Id = "adxRibbonGroup_737c08db805245a480d8ca1b9eb41fab"
         Me.rnbAbout.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.rnbAbout.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.rnbAbout.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'rbnBtnSelectFields
         '
@@ -95,7 +95,7 @@ Partial Public Class AddinModule
         Me.rbnBtnSelectFields.Image = 0
         Me.rbnBtnSelectFields.ImageList = Me.ImageList1
         Me.rbnBtnSelectFields.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.rbnBtnSelectFields.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.rbnBtnSelectFields.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'rbnBtnSelectTables
         '
@@ -104,7 +104,7 @@ Partial Public Class AddinModule
         Me.rbnBtnSelectTables.Image = 1
         Me.rbnBtnSelectTables.ImageList = Me.ImageList1
         Me.rbnBtnSelectTables.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.rbnBtnSelectTables.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.rbnBtnSelectTables.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'rbnBtnABout
         '
@@ -113,13 +113,13 @@ Partial Public Class AddinModule
         Me.rbnBtnABout.Image = 2
         Me.rbnBtnABout.ImageList = Me.ImageList1
         Me.rbnBtnABout.ImageTransparentColor = System.Drawing.Color.White
-        Me.rbnBtnABout.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.rbnBtnABout.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonOfficeMenu1
         '
         Me.AdxRibbonOfficeMenu1.Controls.Add(Me.AdxRibbonButton1)
         Me.AdxRibbonOfficeMenu1.Controls.Add(Me.AdxRibbonButton2)
-        Me.AdxRibbonOfficeMenu1.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonOfficeMenu1.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButton1
         '
@@ -128,14 +128,14 @@ Partial Public Class AddinModule
         Me.AdxRibbonButton1.Image = 3
         Me.AdxRibbonButton1.ImageList = Me.ImageList1
         Me.AdxRibbonButton1.ImageTransparentColor = System.Drawing.Color.White
-        Me.AdxRibbonButton1.Ribbons = CType(1048576L, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonButton1.Ribbons = CType(1048576L, AddinExpress.MSO.ADXRibbons)
         '
         'AdxRibbonButton2
         '
         Me.AdxRibbonButton2.Caption = "Gallanex Test"
         Me.AdxRibbonButton2.Id = "adxRibbonButton_0f06c21c79eb47c0ad802b57bca682d5"
         Me.AdxRibbonButton2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxRibbonButton2.Ribbons = CType(51265L, ObroVik.MSO.ADXRibbons)
+        Me.AdxRibbonButton2.Ribbons = CType(51265L, AddinExpress.MSO.ADXRibbons)
         '
         'AdxToolBarGallanexWord
         '
@@ -145,8 +145,8 @@ Partial Public Class AddinModule
         Me.AdxToolBarGallanexWord.Controls.Add(Me.bToolBarSelectTables)
         Me.AdxToolBarGallanexWord.Controls.Add(Me.cbToolbarAbout)
         Me.AdxToolBarGallanexWord.Description = "Word Toolbar"
-        Me.AdxToolBarGallanexWord.Position = ObroVik.MSO.ADXMsoBarPosition.msoBarFloating
-        Me.AdxToolBarGallanexWord.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaWord
+        Me.AdxToolBarGallanexWord.Position = AddinExpress.MSO.ADXMsoBarPosition.msoBarFloating
+        Me.AdxToolBarGallanexWord.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaWord
         Me.AdxToolBarGallanexWord.UpdateCounter = 49
         Me.AdxToolBarGallanexWord.UseForRibbon = True
         '
@@ -158,7 +158,7 @@ Partial Public Class AddinModule
         Me.cbToolBarSelectFields.Image = 0
         Me.cbToolBarSelectFields.ImageList = Me.ImageList1
         Me.cbToolBarSelectFields.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.cbToolBarSelectFields.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.cbToolBarSelectFields.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.cbToolBarSelectFields.TooltipText = "Select Native ACT! Fields"
         Me.cbToolBarSelectFields.UpdateCounter = 30
         '
@@ -170,7 +170,7 @@ Partial Public Class AddinModule
         Me.bToolBarSelectTables.Image = 1
         Me.bToolBarSelectTables.ImageList = Me.ImageList1
         Me.bToolBarSelectTables.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.bToolBarSelectTables.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.bToolBarSelectTables.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.bToolBarSelectTables.TooltipText = "Select Child Fields to place inside a table"
         Me.bToolBarSelectTables.UpdateCounter = 9
         '
@@ -182,7 +182,7 @@ Partial Public Class AddinModule
         Me.cbToolbarAbout.Image = 2
         Me.cbToolbarAbout.ImageList = Me.ImageList1
         Me.cbToolbarAbout.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.cbToolbarAbout.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.cbToolbarAbout.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.cbToolbarAbout.TooltipText = "About Gallanex"
         Me.cbToolbarAbout.UpdateCounter = 24
         '
@@ -191,8 +191,8 @@ Partial Public Class AddinModule
         Me.AdxCommandBarGallanexWord.CommandBarName = "Menu Bar"
         Me.AdxCommandBarGallanexWord.CommandBarTag = "c2d487e5-ba27-47c2-9301-312a6560835c"
         Me.AdxCommandBarGallanexWord.Controls.Add(Me.AdxCommandBarPopup2)
-        Me.AdxCommandBarGallanexWord.Position = ObroVik.MSO.ADXMsoBarPosition.msoBarMenuBar
-        Me.AdxCommandBarGallanexWord.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaWord
+        Me.AdxCommandBarGallanexWord.Position = AddinExpress.MSO.ADXMsoBarPosition.msoBarMenuBar
+        Me.AdxCommandBarGallanexWord.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaWord
         Me.AdxCommandBarGallanexWord.UpdateCounter = 53
         Me.AdxCommandBarGallanexWord.UseForRibbon = True
         '
@@ -206,8 +206,8 @@ Partial Public Class AddinModule
         Me.AdxCommandBarPopup2.ControlTag = "221e6a2c-6db4-4307-acc8-94d96b7946c2"
         Me.AdxCommandBarPopup2.Height = 24
         Me.AdxCommandBarPopup2.Id = 10162008
-        Me.AdxCommandBarPopup2.OlExplorerItemTypes = CType(0, ObroVik.MSO.ADXOlExplorerItemTypes)
-        Me.AdxCommandBarPopup2.OlInspectorItemTypes = CType(0, ObroVik.MSO.ADXOlInspectorItemTypes)
+        Me.AdxCommandBarPopup2.OlExplorerItemTypes = CType(0, AddinExpress.MSO.ADXOlExplorerItemTypes)
+        Me.AdxCommandBarPopup2.OlInspectorItemTypes = CType(0, AddinExpress.MSO.ADXOlInspectorItemTypes)
         Me.AdxCommandBarPopup2.UpdateCounter = 17
         '
         'cbSelectFields
@@ -217,9 +217,9 @@ Partial Public Class AddinModule
         Me.cbSelectFields.Image = 0
         Me.cbSelectFields.ImageList = Me.ImageList1
         Me.cbSelectFields.ImageTransparentColor = System.Drawing.Color.White
-        Me.cbSelectFields.OlExplorerItemTypes = CType(0, ObroVik.MSO.ADXOlExplorerItemTypes)
-        Me.cbSelectFields.OlInspectorItemTypes = CType(0, ObroVik.MSO.ADXOlInspectorItemTypes)
-        Me.cbSelectFields.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.cbSelectFields.OlExplorerItemTypes = CType(0, AddinExpress.MSO.ADXOlExplorerItemTypes)
+        Me.cbSelectFields.OlInspectorItemTypes = CType(0, AddinExpress.MSO.ADXOlInspectorItemTypes)
+        Me.cbSelectFields.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.cbSelectFields.UpdateCounter = 29
         '
         'AdxCommandBarButton2
@@ -229,8 +229,8 @@ Partial Public Class AddinModule
         Me.AdxCommandBarButton2.Image = 1
         Me.AdxCommandBarButton2.ImageList = Me.ImageList1
         Me.AdxCommandBarButton2.ImageTransparentColor = System.Drawing.Color.Transparent
-        Me.AdxCommandBarButton2.OlExplorerItemTypes = CType(0, ObroVik.MSO.ADXOlExplorerItemTypes)
-        Me.AdxCommandBarButton2.OlInspectorItemTypes = CType(0, ObroVik.MSO.ADXOlInspectorItemTypes)
+        Me.AdxCommandBarButton2.OlExplorerItemTypes = CType(0, AddinExpress.MSO.ADXOlExplorerItemTypes)
+        Me.AdxCommandBarButton2.OlInspectorItemTypes = CType(0, AddinExpress.MSO.ADXOlInspectorItemTypes)
         Me.AdxCommandBarButton2.UpdateCounter = 5
         '
         'cbAbout
@@ -241,9 +241,9 @@ Partial Public Class AddinModule
         Me.cbAbout.Image = 2
         Me.cbAbout.ImageList = Me.ImageList1
         Me.cbAbout.ImageTransparentColor = System.Drawing.Color.Fuchsia
-        Me.cbAbout.OlExplorerItemTypes = CType(0, ObroVik.MSO.ADXOlExplorerItemTypes)
-        Me.cbAbout.OlInspectorItemTypes = CType(0, ObroVik.MSO.ADXOlInspectorItemTypes)
-        Me.cbAbout.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.cbAbout.OlExplorerItemTypes = CType(0, AddinExpress.MSO.ADXOlExplorerItemTypes)
+        Me.cbAbout.OlInspectorItemTypes = CType(0, AddinExpress.MSO.ADXOlInspectorItemTypes)
+        Me.cbAbout.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.cbAbout.TooltipText = "About Gallanex"
         Me.cbAbout.UpdateCounter = 26
         '
@@ -255,7 +255,7 @@ Partial Public Class AddinModule
         Me.AdxCommandBar1.Controls.Add(Me.AdxCmdAttachtoOpportunity)
         Me.AdxCommandBar1.Controls.Add(Me.AdxCmdABoutOutlook)
         Me.AdxCommandBar1.Description = "Word Toolbar"
-        Me.AdxCommandBar1.SupportedApps = ObroVik.MSO.ADXOfficeHostApp.ohaOutlook
+        Me.AdxCommandBar1.SupportedApps = AddinExpress.MSO.ADXOfficeHostApp.ohaOutlook
         Me.AdxCommandBar1.UpdateCounter = 61
         Me.AdxCommandBar1.UseForRibbon = True
         '
@@ -274,7 +274,7 @@ Partial Public Class AddinModule
         Me.AdxCmdAttachtoOpportunity.Image = 0
         Me.AdxCmdAttachtoOpportunity.ImageList = Me.ImageList1
         Me.AdxCmdAttachtoOpportunity.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.AdxCmdAttachtoOpportunity.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.AdxCmdAttachtoOpportunity.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.AdxCmdAttachtoOpportunity.TooltipText = "Attach to Opportunity"
         Me.AdxCmdAttachtoOpportunity.UpdateCounter = 40
         '
@@ -286,7 +286,7 @@ Partial Public Class AddinModule
         Me.AdxCmdABoutOutlook.Image = 2
         Me.AdxCmdABoutOutlook.ImageList = Me.ImageList1
         Me.AdxCmdABoutOutlook.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.AdxCmdABoutOutlook.Style = ObroVik.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
+        Me.AdxCmdABoutOutlook.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
         Me.AdxCmdABoutOutlook.TooltipText = "About Gallanex"
         Me.AdxCmdABoutOutlook.UpdateCounter = 32
         '
@@ -294,7 +294,7 @@ Partial Public Class AddinModule
         '
         Me.AddinName = "CytaRo.V4"
 
-        Me.SupportedApps = CType((ObroVik.MSO.ADXOfficeHostApp.ohaWord Or ObroVik.MSO.ADXOfficeHostApp.ohaOutlook), ObroVik.MSO.ADXOfficeHostApp)
+        Me.SupportedApps = CType((AddinExpress.MSO.ADXOfficeHostApp.ohaWord Or AddinExpress.MSO.ADXOfficeHostApp.ohaOutlook), AddinExpress.MSO.ADXOfficeHostApp)
 
     End Sub
     'Required by the Add-in Express add-in
@@ -306,12 +306,12 @@ Partial Public Class AddinModule
     End Function
     <System.Runtime.InteropServices.ComRegisterFunctionAttribute()> _
     Public Shared Sub AddinRegister(ByVal t As Type)
-        ObroVik.MSO.ADXAddinModule.ADXRegister(t)
+        AddinExpress.MSO.ADXAddinModule.ADXRegister(t)
     End Sub
 
     <System.Runtime.InteropServices.ComUnregisterFunctionAttribute()> _
     Public Shared Sub AddinUnregister(ByVal t As Type)
-        ObroVik.MSO.ADXAddinModule.ADXUnregister(t)
+        AddinExpress.MSO.ADXAddinModule.ADXUnregister(t)
     End Sub
     'Required by Add-in Express - do not modify
     'Do not  remove UninstallControls override

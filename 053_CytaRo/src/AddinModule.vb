@@ -1,4 +1,4 @@
-Imports ObroVik.MSO
+Imports AddinExpress.MSO
 Imports System.Runtime.InteropServices
 Imports Act.Framework
 Imports Gallanex.SqlHelper
@@ -49,7 +49,7 @@ Public Class AddinModule
 
 
 
-    Private Sub rbnBtnSelectFields_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnSelectFields.OnClick
+    Private Sub rbnBtnSelectFields_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnSelectFields.OnClick
 
 
         Dim Frm As New frmSelectFields()
@@ -58,14 +58,14 @@ Public Class AddinModule
 
     End Sub
 
-    Private Sub rbnBtnSelectTables_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnSelectTables.OnClick
+    Private Sub rbnBtnSelectTables_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnSelectTables.OnClick
         Dim Frm As New frmSelectTables()
         Frm.AddInModule = Me
         Frm.Show()
 
     End Sub
 
-    Private Sub rbnBtnABout_OnClick(ByVal sender As Object, ByVal control As ObroVik.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnABout.OnClick
+    Private Sub rbnBtnABout_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles rbnBtnABout.OnClick
         Dim Frm As New frmAboutBox()
         Frm.ShowDialog()
     End Sub
@@ -234,7 +234,7 @@ Public Class AddinModule
         Return CType(HostApplication, Outlook.Application)
     End Function
 #Region " Error "
-    Private Sub AddinModule_OnError(ByVal e As ObroVik.MSO.ADXErrorEventArgs) Handles MyBase.OnError
+    Private Sub AddinModule_OnError(ByVal e As AddinExpress.MSO.ADXErrorEventArgs) Handles MyBase.OnError
         ' Marking the error handled stops the Add-in Express default handling. The message box is
         ' shown instead.
         e.Handled = True

@@ -1,6 +1,6 @@
-// Stands in for ObroVik.MSO.ADXAddinModule (Add-in Express for Office, outside code that can't be had): the base of an Office add-in's module: the host creates it, gives it the host application and shows
+// Stands in for AddinExpress.MSO.ADXAddinModule (Add-in Express for Office, outside code that can't be had): the base of an Office add-in's module: the host creates it, gives it the host application and shows
 // the ribbon and command bar controls it holds; an exception from a handler the host runs goes to OnError.
-namespace ObroVik.MSO
+namespace AddinExpress.MSO
 {
     public class ADXAddinModule : System.ComponentModel.Component
     {

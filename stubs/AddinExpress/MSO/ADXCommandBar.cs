@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXCommandBar (Add-in Express for Office, outside code that can't be had): a command bar (toolbar) of the host and its controls.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXCommandBar (Add-in Express for Office, outside code that can't be had): a command bar (toolbar) of the host and its controls.
+namespace AddinExpress.MSO
 {
     public class ADXCommandBar : System.ComponentModel.Component
     {

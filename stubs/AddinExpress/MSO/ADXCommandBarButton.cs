@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXCommandBarButton (Add-in Express for Office, outside code that can't be had): a command bar button; the host calls PerformClick when the user clicks it.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXCommandBarButton (Add-in Express for Office, outside code that can't be had): a command bar button; the host calls PerformClick when the user clicks it.
+namespace AddinExpress.MSO
 {
     public class ADXCommandBarButton : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXCommandBarPopup (Add-in Express for Office, outside code that can't be had): a pop-up menu on a command bar and its controls.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXCommandBarPopup (Add-in Express for Office, outside code that can't be had): a pop-up menu on a command bar and its controls.
+namespace AddinExpress.MSO
 {
     public class ADXCommandBarPopup : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXErrorEventArgs (Add-in Express for Office, outside code that can't be had): an exception that an add-in's event handler let out.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXErrorEventArgs (Add-in Express for Office, outside code that can't be had): an exception that an add-in's event handler let out.
+namespace AddinExpress.MSO
 {
     public class ADXErrorEventArgs : System.EventArgs
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXMainMenu (Add-in Express for Office, outside code that can't be had): the controls an add-in adds to the host's main menu.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXMainMenu (Add-in Express for Office, outside code that can't be had): the controls an add-in adds to the host's main menu.
+namespace AddinExpress.MSO
 {
     public class ADXMainMenu : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXMsoBarPosition (Add-in Express for Office, outside code that can't be had): where a command bar docks.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXMsoBarPosition (Add-in Express for Office, outside code that can't be had): where a command bar docks.
+namespace AddinExpress.MSO
 {
     public enum ADXMsoBarPosition
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXMsoButtonStyle (Add-in Express for Office, outside code that can't be had): how a command bar button shows its icon and caption.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXMsoButtonStyle (Add-in Express for Office, outside code that can't be had): how a command bar button shows its icon and caption.
+namespace AddinExpress.MSO
 {
     public enum ADXMsoButtonStyle
     {

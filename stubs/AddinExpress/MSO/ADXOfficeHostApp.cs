@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXOfficeHostApp (Add-in Express for Office, outside code that can't be had): the Office programs an add-in or command bar is for (flags).
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXOfficeHostApp (Add-in Express for Office, outside code that can't be had): the Office programs an add-in or command bar is for (flags).
+namespace AddinExpress.MSO
 {
     [System.Flags]
     public enum ADXOfficeHostApp

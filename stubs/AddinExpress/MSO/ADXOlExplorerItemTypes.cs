@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXOlExplorerItemTypes (Add-in Express for Office, outside code that can't be had): the Outlook folder item kinds a control shows for in the main window.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXOlExplorerItemTypes (Add-in Express for Office, outside code that can't be had): the Outlook folder item kinds a control shows for in the main window.
+namespace AddinExpress.MSO
 {
     [System.Flags]
     public enum ADXOlExplorerItemTypes

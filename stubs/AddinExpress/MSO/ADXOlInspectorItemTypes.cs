@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXOlInspectorItemTypes (Add-in Express for Office, outside code that can't be had): the Outlook item kinds a control shows for in an item window.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXOlInspectorItemTypes (Add-in Express for Office, outside code that can't be had): the Outlook item kinds a control shows for in an item window.
+namespace AddinExpress.MSO
 {
     [System.Flags]
     public enum ADXOlInspectorItemTypes

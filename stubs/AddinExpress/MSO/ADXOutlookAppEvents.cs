@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXOutlookAppEvents (Add-in Express for Office, outside code that can't be had): the Outlook application's events, for an add-in module.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXOutlookAppEvents (Add-in Express for Office, outside code that can't be had): the Outlook application's events, for an add-in module.
+namespace AddinExpress.MSO
 {
     public class ADXOutlookAppEvents : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbonButton (Add-in Express for Office, outside code that can't be had): a ribbon button; the host calls PerformClick when the user presses it.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbonButton (Add-in Express for Office, outside code that can't be had): a ribbon button; the host calls PerformClick when the user presses it.
+namespace AddinExpress.MSO
 {
     public class ADXRibbonButton : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbonGroup (Add-in Express for Office, outside code that can't be had): a group of ribbon controls on a tab.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbonGroup (Add-in Express for Office, outside code that can't be had): a group of ribbon controls on a tab.
+namespace AddinExpress.MSO
 {
     public class ADXRibbonGroup : System.ComponentModel.Component
     {

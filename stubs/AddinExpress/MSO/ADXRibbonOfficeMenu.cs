@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbonOfficeMenu (Add-in Express for Office, outside code that can't be had): the controls an add-in adds to the Office button's menu.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbonOfficeMenu (Add-in Express for Office, outside code that can't be had): the controls an add-in adds to the Office button's menu.
+namespace AddinExpress.MSO
 {
     public class ADXRibbonOfficeMenu : System.ComponentModel.Component
     {

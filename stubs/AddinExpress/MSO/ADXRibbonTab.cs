@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbonTab (Add-in Express for Office, outside code that can't be had): a ribbon tab and the groups it holds.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbonTab (Add-in Express for Office, outside code that can't be had): a ribbon tab and the groups it holds.
+namespace AddinExpress.MSO
 {
     public class ADXRibbonTab : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbonXControlSize (Add-in Express for Office, outside code that can't be had): the size of a ribbon button.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbonXControlSize (Add-in Express for Office, outside code that can't be had): the size of a ribbon button.
+namespace AddinExpress.MSO
 {
     public enum ADXRibbonXControlSize
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXRibbons (Add-in Express for Office, outside code that can't be had): the Office ribbons a ribbon control shows in (flags).
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXRibbons (Add-in Express for Office, outside code that can't be had): the Office ribbons a ribbon control shows in (flags).
+namespace AddinExpress.MSO
 {
     [System.Flags]
     public enum ADXRibbons : long

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.ADXWordAppEvents (Add-in Express for Office, outside code that can't be had): the Word application's events, for an add-in module.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.ADXWordAppEvents (Add-in Express for Office, outside code that can't be had): the Word application's events, for an add-in module.
+namespace AddinExpress.MSO
 {
     public class ADXWordAppEvents : System.ComponentModel.Component
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.MSO.IRibbonControl (Add-in Express for Office, outside code that can't be had): the ribbon control a ribbon event comes from.
-namespace ObroVik.MSO
+// Stands in for AddinExpress.MSO.IRibbonControl (Add-in Express for Office, outside code that can't be had): the ribbon control a ribbon event comes from.
+namespace AddinExpress.MSO
 {
     public interface IRibbonControl
     {

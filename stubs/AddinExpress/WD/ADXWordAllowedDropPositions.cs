@@ -1,5 +1,5 @@
-// Stands in for ObroVik.WD.ADXWordAllowedDropPositions (Add-in Express for Office, outside code that can't be had): where the user may dock a Word task pane (flags).
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordAllowedDropPositions (Add-in Express for Office, outside code that can't be had): where the user may dock a Word task pane (flags).
+namespace AddinExpress.WD
 {
     [System.Flags]
     public enum ADXWordAllowedDropPositions

@@ -1,9 +1,9 @@
-// Stands in for ObroVik.WD.ADXWordTaskPane (Add-in Express for Office, outside code that can't be had): a task pane (a user control) that Word shows beside its documents.
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordTaskPane (Add-in Express for Office, outside code that can't be had): a task pane (a user control) that Word shows beside its documents.
+namespace AddinExpress.WD
 {
     public class ADXWordTaskPane : System.Windows.Forms.UserControl
     {
         /// <summary>The add-in module that shows the pane.</summary>
-        public ObroVik.MSO.ADXAddinModule AddinModule { get; set; }
+        public AddinExpress.MSO.ADXAddinModule AddinModule { get; set; }
     }
 }

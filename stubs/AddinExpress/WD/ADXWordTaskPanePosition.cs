@@ -1,5 +1,5 @@
-// Stands in for ObroVik.WD.ADXWordTaskPanePosition (Add-in Express for Office, outside code that can't be had): where a Word task pane is docked.
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordTaskPanePosition (Add-in Express for Office, outside code that can't be had): where a Word task pane is docked.
+namespace AddinExpress.WD
 {
     public enum ADXWordTaskPanePosition
     {

@@ -1,5 +1,5 @@
-// Stands in for ObroVik.WD.ADXWordTaskPanesCollection (Add-in Express for Office, outside code that can't be had): the task pane kinds a manager holds.
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordTaskPanesCollection (Add-in Express for Office, outside code that can't be had): the task pane kinds a manager holds.
+namespace AddinExpress.WD
 {
     public class ADXWordTaskPanesCollection : System.Collections.ObjectModel.Collection<ADXWordTaskPanesCollectionItem>
     {

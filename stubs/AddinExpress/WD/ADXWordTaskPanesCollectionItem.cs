@@ -1,5 +1,5 @@
-// Stands in for ObroVik.WD.ADXWordTaskPanesCollectionItem (Add-in Express for Office, outside code that can't be had): one task pane kind of a module: the pane class it creates and how it is shown.
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordTaskPanesCollectionItem (Add-in Express for Office, outside code that can't be had): one task pane kind of a module: the pane class it creates and how it is shown.
+namespace AddinExpress.WD
 {
     public class ADXWordTaskPanesCollectionItem : System.ComponentModel.Component
     {

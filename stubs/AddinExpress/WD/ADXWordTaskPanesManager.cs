@@ -1,5 +1,5 @@
-// Stands in for ObroVik.WD.ADXWordTaskPanesManager (Add-in Express for Office, outside code that can't be had): the task panes of an add-in module for Word.
-namespace ObroVik.WD
+// Stands in for AddinExpress.WD.ADXWordTaskPanesManager (Add-in Express for Office, outside code that can't be had): the task panes of an add-in module for Word.
+namespace AddinExpress.WD
 {
     public class ADXWordTaskPanesManager : System.ComponentModel.Component
     {
@@ -18,9 +18,9 @@ namespace ObroVik.WD
         public ADXWordVisualStyle VisualStyle { get; set; }
 
         /// <summary>The module whose panes these are.</summary>
-        public ObroVik.MSO.ADXAddinModule Owner { get; private set; }
+        public AddinExpress.MSO.ADXAddinModule Owner { get; private set; }
 
-        public void SetOwner(ObroVik.MSO.ADXAddinModule owner)
+        public void SetOwner(AddinExpress.MSO.ADXAddinModule owner)
         {
             Owner = owner;
         }
