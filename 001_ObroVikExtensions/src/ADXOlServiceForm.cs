@@ -2,7 +2,7 @@
 
 using System;
 
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
   internal class ADXOlServiceForm : ADXForm
   {

@@ -1,6 +1,6 @@
 #pragma warning disable 1591
 
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
   /// <summary>
   /// Values are bit flags and can be combined; zero means no option.

@@ -6,7 +6,7 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using ObroVik.Extensions;
+using AddinExpress.Extensions;
 
 namespace AddinExpressHost
 {

@@ -1,5 +1,5 @@
 using System;
-using ObroVik.Extensions;
+using AddinExpress.Extensions;
 using Xunit;
 
 namespace ObroVik.Tests

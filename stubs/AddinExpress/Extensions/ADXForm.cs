@@ -3,7 +3,7 @@
 using System;
 using System.Windows.Forms;
 
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class ADXForm : Form
     {

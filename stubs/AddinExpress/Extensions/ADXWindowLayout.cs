@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's ADXWindowLayout (outside code that can't be had): where a form sits in the host's window.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public enum ADXWindowLayout
     {

@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's AdxAppWindow (outside code that can't be had): the host window a form is docked into, with its screen position.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxAppWindow
     {

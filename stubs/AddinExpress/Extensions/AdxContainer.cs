@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's AdxContainer (outside code that can't be had): the container window between a form and its host window.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxContainer
     {

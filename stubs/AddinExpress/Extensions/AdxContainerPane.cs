@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's container pane base (outside code that can't be had): the pane of a container.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxContainerPane
     {

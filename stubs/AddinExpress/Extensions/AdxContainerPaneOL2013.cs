@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's AdxContainerPaneOL2013 (outside code that can't be had): the container pane kind for Outlook 2013.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxContainerPaneOL2013 : AdxContainerPane
     {

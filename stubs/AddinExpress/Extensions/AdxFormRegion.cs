@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's AdxFormRegion (outside code that can't be had): the form region that holds a form.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxFormRegion
     {

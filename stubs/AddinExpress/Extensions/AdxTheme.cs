@@ -1,5 +1,5 @@
 // Stands in for Add-in Express's AdxTheme (outside code that can't be had): the host's colour theme that a form is drawn in.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public class AdxTheme
     {

@@ -1,5 +1,5 @@
 // Stands in for the framework's screen position record (outside code that can't be had): left, top, width and height in screen pixels.
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public struct AdxWindowPos
     {

@@ -2,7 +2,7 @@
 using System;
 using System.Diagnostics;
 
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public sealed class LogIndent : IDisposable
     {

@@ -1,7 +1,7 @@
 // Stands in for the framework's WindowsAPI wrapper (outside code that can't be had): LockWindowUpdate keeps one locked window at a time; IntPtr.Zero unlocks.
 using System;
 
-namespace ObroVik.Extensions
+namespace AddinExpress.Extensions
 {
     public static class WindowsAPI
     {
