@@ -1,4 +1,4 @@
-// Example host for 001 ObroVik.Extensions. It does what Add-in Express does when it docks the service form into an
+// Example host for 001 AddinExpress.Extensions. It does what Add-in Express does when it docks the service form into an
 // Outlook window: creates the form's host objects, locks the host window, lets the form offset its position, applies
 // the positions and unlocks. A plain window stands in for the Outlook window.
 //   AddinExpressHost.exe [hostVersion] [inspector|explorer] [itemType] [--close-after SECONDS]
