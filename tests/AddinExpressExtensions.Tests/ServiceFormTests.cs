@@ -2,7 +2,7 @@ using System;
 using AddinExpress.Extensions;
 using Xunit;
 
-namespace ObroVik.Tests
+namespace AddinExpressExtensions.Tests
 {
     public class ServiceFormTests
     {
