@@ -1,8 +1,8 @@
 Imports Gallanex.Common.Data
 Imports Xunit
 
-' Issue 81: the named date ranges end at the last second of their period.
-Public Class SqlDateRangeMends81Tests
+' The named date ranges end at the last second of their period.
+Public Class SqlDateRangeTests
 
     <Fact>
     Public Sub Current_year_and_quarter_end_on_their_last_second()

@@ -3,8 +3,8 @@ Imports System.Text.RegularExpressions
 Imports Gallanex.Common.Data
 Imports Xunit
 
-' Issue 99's mends of the script engine's wrapper classes (DynamicLibraries).
-Public Class DataMends99Tests
+' The script engine's wrapper classes (DynamicLibraries).
+Public Class DynamicLibrariesTests
 
     ' The Contact class, on a database with a second contact field "Phone #" beside "Phone": both display names
     ' strip to Phone, and each field gets a property of its own (both were named Phone, so the class, and with it

@@ -1,8 +1,8 @@
 Imports Gallanex.Common.Data
 Imports Xunit
 
-' Issue 81: the script helpers take dates given as text, as IsDate accepts them.
-Public Class ValueMends81Tests
+' The script helpers take dates given as text, as IsDate accepts them.
+Public Class ValueTests
 
     <Fact>
     Public Sub Date_text_is_read_as_a_date()
