@@ -2,8 +2,8 @@ Imports Gallanex.Common.GridEx
 Imports Janus.Windows.GridEX
 Imports Xunit
 
-' Issue 67's mends of the GridEx export styles.
-Public Class GridExMendTests
+' The GridEx export styles.
+Public Class ExportStyleTests
 
     <Fact>
     Public Sub A_struck_out_and_underlined_style_exports_both_decorations()

@@ -4,9 +4,9 @@ Imports Janus.Windows.GridEX
 Imports Xunit
 Imports Excel = Microsoft.Office.Interop.Excel
 
-' Issue 83's mends of GridExFunctions: the Excel and HTML export styles, the column-set Excel
+' GridExFunctions: the Excel and HTML export styles, the column-set Excel
 ' export and the columns made by GridExColumnCreate.
-Public Class GridExFunctionsMends83Tests
+Public Class GridExFunctionsTests
 
     Private Shared Function GridOverTable(ParamArray names() As String) As Janus.Windows.GridEX.GridEX
         Dim table As New DataTable("Contacts")

@@ -1,8 +1,8 @@
 Imports Gallanex.Common.GridEx
 Imports Xunit
 
-' Issue 81's mend of the HTML export cells (GridExFunctions.12, built as 068's GridExFunctions.11).
-Public Class GridExFunctions12Mends81Tests
+' The HTML export cells (GridExFunctions.12, built as 068's GridExFunctions.11).
+Public Class HtmlCellExportTests
 
     <Fact>
     Public Sub A_cell_text_with_markup_characters_is_exported_encoded()

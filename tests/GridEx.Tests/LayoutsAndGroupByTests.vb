@@ -5,8 +5,8 @@ Imports Janus.Windows.UI.CommandBars
 Imports Janus.Windows.UI.Dock
 Imports Xunit
 
-' Issue 81's mends of the toolbar and panel layouts and of the group-by dialog.
-Public Class ToolbarFunctionsMends81Tests
+' The toolbar and panel layouts and the group-by dialog.
+Public Class ToolbarFunctionsTests
 
     <Fact>
     Public Sub A_factory_layout_that_fails_to_load_is_kept()
@@ -23,7 +23,7 @@ Public Class ToolbarFunctionsMends81Tests
 
 End Class
 
-Public Class PanelFunctionsMends81Tests
+Public Class PanelFunctionsTests
 
     <Fact>
     Public Sub A_layout_that_fails_to_load_can_be_saved_over()
@@ -46,7 +46,7 @@ Public Class PanelFunctionsMends81Tests
 
 End Class
 
-Public Class GroupByMends81Tests
+Public Class GroupByHiddenColumnTests
 
     <Fact>
     Public Sub A_first_group_on_a_hidden_column_leaves_the_visible_group()
