@@ -3,10 +3,10 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 79's mends of the Impact plug-in class and its contact detail buttons, as the host's start joins the plug-in
+''' The Impact plug-in class and its contact detail buttons, as the host's start joins the plug-in
 ''' (ActHost.exe in an application domain of its own, as in ImpactTests).
 ''' </summary>
-Public Class ImpactMends79Tests
+Public Class ContactFieldButtonsLayoutTests
 
     ''' <summary>
     ''' Behind the licence check, with the phone and e-mail buttons switched on: the contact detail view shown, then a

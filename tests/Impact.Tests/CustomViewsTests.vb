@@ -3,14 +3,14 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 79: ImpactforACT's custom views and its views in the host's lists, as the host's start joins it (ActHost.exe
+''' ImpactforACT's custom views and its views in the host's lists, as the host's start joins it (ActHost.exe
 ''' in an application domain of its own, as in LicensedViewsTests), behind the licence check.
 ''' </summary>
-Public Class CustomViewsMends79Tests
+Public Class CustomViewsTests
 
     ''' <summary>What the hand noted.</summary>
     Private Shared Function Run(ByVal Mode As String, ByVal Job As String) As String()
-        Return DomainHand.Run(Of CustomViewsHand79, String())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Mode, Job), Function(Hand) Hand.Noted.ToArray())
+        Return DomainHand.Run(Of CustomViewsHand, String())(Host.SampleCopy(), Sub(Hand) Hand.Arm(Mode, Job), Function(Hand) Hand.Noted.ToArray())
     End Function
 
     ''' <summary>
@@ -45,7 +45,7 @@ End Class
 ''' A user's hand in the host's application domain: once the host is logged on it goes behind the licence check as
 ''' LicensedHand does (the plug-in's mode set as a licensed start sets it) and notes what the plug-in shows.
 ''' </summary>
-Public Class CustomViewsHand79
+Public Class CustomViewsHand
     Inherits DomainHand
 
     Public Noted As New List(Of String)
@@ -68,7 +68,7 @@ Public Class CustomViewsHand79
             Noted.Add(If(View Is Nothing, "", View.EntityName))
             For Each Views As Type In AppDomain.CurrentDomain.GetAssemblies().Select(Function(A) A.GetType("Gallanex.Common.Toolkit.Views")).Where(Function(T) T IsNot Nothing).ToList()
                 Dim BeforeNew As EventInfo = Views.GetEvent("BeforeNew")
-                Dim Handler As [Delegate] = [Delegate].CreateDelegate(BeforeNew.EventHandlerType, Me, GetType(CustomViewsHand79).GetMethod("CancelNew"))
+                Dim Handler As [Delegate] = [Delegate].CreateDelegate(BeforeNew.EventHandlerType, Me, GetType(CustomViewsHand).GetMethod("CancelNew"))
                 BeforeNew.AddEventHandler(Nothing, Handler)
                 Restore.Add(Sub() BeforeNew.RemoveEventHandler(Nothing, Handler))
             Next

@@ -2,11 +2,11 @@ Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
-''' ImpactforACT's formulas on the contact detail view (issue 79), as the host's start joins the plug-in (ActHost.exe in
+''' ImpactforACT's formulas on the contact detail view, as the host's start joins the plug-in (ActHost.exe in
 ''' an application domain of its own, as in ImpactTests): a formula whose field a user changes writes its result into
 ''' the contact's result field. The data file gives its contacts two number fields, Units and Total.
 ''' </summary>
-Public Class MathMends79Tests
+Public Class MathTests
 
     ''' <summary>Total, as the hand read it back from the data file, after Units was set to 3 on the contact.</summary>
     Private Shared Function Total(ByVal Formula As String, ByVal OtherContact As Boolean) As String
@@ -17,7 +17,7 @@ Public Class MathMends79Tests
                                                                     New XElement("DisplayName", StrConv(Column, VbStrConv.ProperCase)), New XElement("DataType", "Number")))
         Next
         File.Save(Data)
-        Return DomainHand.Run(Of MathHand79, String)(Data, Sub(Hand) Hand.Arm(Formula, OtherContact), Function(Hand) Hand.Total)
+        Return DomainHand.Run(Of MathHand, String)(Data, Sub(Hand) Hand.Arm(Formula, OtherContact), Function(Hand) Hand.Total)
     End Function
 
     ''' <summary>
@@ -46,7 +46,7 @@ End Class
 ''' (Total from Units, active, with no override field). It shows the contact detail view (and, if asked, makes Dana Moss
 ''' the current contact), sets Units to 3 on the current contact and reads the contact's Total back from the data file.
 ''' </summary>
-Public Class MathHand79
+Public Class MathHand
     Inherits DomainHand
 
     Public Total As String

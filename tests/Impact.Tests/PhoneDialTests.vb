@@ -6,7 +6,7 @@ Imports Xunit
 ''' The phone button's Record History... window (frmPhoneDial, 036's, built into the plug-in): OK records one history
 ''' of the current contact.
 ''' </summary>
-Public Class PhoneDialMends79Tests
+Public Class PhoneDialTests
 
     ''' <summary>
     ''' A date and time picked in the window, the timer never started: the history starts and ends at the picked
