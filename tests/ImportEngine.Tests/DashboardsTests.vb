@@ -6,10 +6,10 @@ Imports Gallanex.Common.GridEx
 Imports Janus.Windows.GridEX
 
 ''' <summary>
-''' Issue 99's mends of the dashboard designer (011): the date range a history chart's designer starts on, and the SQL
+''' The dashboard designer (011): the date range a history chart's designer starts on, and the SQL
 ''' its filter gives. Components placed as the host's dashboard view places them (as in ListDashboardTests).
 ''' </summary>
-Public Class DashboardsMends99Tests
+Public Class DashboardsTests
 
     ''' <summary>
     ''' A filter condition as Janus's filter editor gives it: a condition on a field, or a group of conditions.

@@ -6,9 +6,9 @@ Imports Gallanex.Common.Classes
 Imports Gallanex.Common.Dashboards.v4
 
 ''' <summary>
-''' Issue 99's mends of the dashboards v4 (010), with the host started on a working copy of the sample database.
+''' The dashboards v4 (010), with the host started on a working copy of the sample database.
 ''' </summary>
-Public Class DashboardsV4Mends99Tests
+Public Class DashboardsV4Tests
 
     ''' <summary>
     ''' Opportunities Dashboard, placed from the dashboard view's toolbox and connected, is headed by its own name and

@@ -6,7 +6,7 @@ Imports Gallanex.Common.Classes
 Imports Gallanex.Common.ImportEngine
 Imports Gallanex.Common.Utilities
 
-Public Class ImportMendsTests
+Public Class ImportTests
 
     ''' <summary>
     ''' A CSV file through a custom table's import (frmImportFromEntity) with the table's ID column as the key and

@@ -4,7 +4,7 @@ Imports Xunit
 Imports DevComponents.DotNetBar
 Imports Gallanex.Common.ImportEngine
 
-Public Class ImporterMendsTests
+Public Class ImporterTests
 
     ''' <summary>
     ''' Imports the CSV text through the import wizard into the ACT! table given, with a custom table ORDERS of that
