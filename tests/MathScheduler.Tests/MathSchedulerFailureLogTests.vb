@@ -6,10 +6,10 @@ Imports Xunit
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Issue 83: a scheduled AI action that fails is recorded as failed in the run's log (LogFile.Automation.txt). A missing
+''' A scheduled AI action that fails is recorded as failed in the run's log (LogFile.Automation.txt). A missing
 ''' layout was dropped and the run logged "Completed!"; a script that doesn't compile left no trace in the log.
 ''' </summary>
-Public Class MathSchedulerMends83Tests
+Public Class MathSchedulerFailureLogTests
 
     <Fact>
     Public Sub MissingLayoutIsLoggedAsFailedNotCompleted()
