@@ -2,11 +2,11 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' 057 AssociatorUpgrade's preferences (issue 81): a name given with spaces around it is stored under the trimmed
+''' 057 AssociatorUpgrade's preferences: a name given with spaces around it is stored under the trimmed
 ''' name, the one the lookup uses, so setting it a second time updates that row (it added a second row, which the key
 ''' on the name refused).
 ''' </summary>
-Public Class AssociatorPreferencesMends81Tests
+Public Class AssociatorPreferencesTests
 
     <Fact>
     Public Sub NameWithSpacesAroundItIsSetTwice()

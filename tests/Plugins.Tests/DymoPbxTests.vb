@@ -5,8 +5,8 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports Gallanex.UI.PBX
 
-''' <summary>Issue 79: DymoAct's label window and the PBX plug-in's 3CX client.</summary>
-Public Class DymoPbxMends79Tests
+''' <summary>DymoAct's label window and the PBX plug-in's 3CX client.</summary>
+Public Class DymoPbxTests
 
     Private Shared ReadOnly Nag() As Object = {"frmNagRegistration", New Action(Of Form)(AddressOf Host.CloseNag), "MessageBox", DialogResult.No}
 

@@ -2,10 +2,10 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' HistoryButtons' timed history window (issue 79's mend of frmRecordHistoryExtended): a button set to open it
+''' HistoryButtons' timed history window (frmRecordHistoryExtended): a button set to open it
 ''' records the history that the timer counted.
 ''' </summary>
-Public Class HistoryTimerMends79Tests
+Public Class HistoryTimerTests
 
     ''' <summary>
     ''' The window opens with its timer running; the user stops it at once, waits three seconds and presses OK:

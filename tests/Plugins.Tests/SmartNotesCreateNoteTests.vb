@@ -4,7 +4,7 @@ Imports Xunit
 Partial Public Class SmartNotesTests
 
     ''' <summary>
-    ''' Issue 83: CreateNote(False) asks for a note without its window, and none opens. The overload dropped its OpenNote,
+    ''' CreateNote(False) asks for a note without its window, and none opens. The overload dropped its OpenNote,
     ''' so the note window opened as for CreateNote(True). (The notes table made as its template would make it, with one
     ''' note on the current contact.)
     ''' </summary>

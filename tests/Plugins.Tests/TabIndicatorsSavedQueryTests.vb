@@ -3,12 +3,12 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' 041 TabIndicators (issue 79): a tab of the user's company or group layout set to show its indicator when the record
+''' 041 TabIndicators: a tab of the user's company or group layout set to show its indicator when the record
 ''' matches saved queries (the settings window lists and stores company queries as .CRY files, group queries as .GRY)
 ''' is marked ON for a record the query finds and OFF for another. The refresh read the contact queries (.QRY) for
 ''' both, so the tab stayed OFF.
 ''' </summary>
-Public Class SmallPluginsMends79Tests
+Public Class TabIndicatorsSavedQueryTests
 
     <Fact>
     Public Sub CompanyTabFollowsItsSavedCompanyQuery()
