@@ -4,10 +4,10 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' 053 CytaRo's attach-to-opportunity window when the mail can't be filed (issue 79): Attach tells the user that
+''' 053 CytaRo's attach-to-opportunity window when the mail can't be filed: Attach tells the user that
 ''' the e-mail was not attached (it only logged the error, and the window stayed as it was).
 ''' </summary>
-Public Class CytaRoMends79Tests
+Public Class CytaRoAttachFailureTests
 
     ''' <summary>The mail's temporary file (GallanexMSG.msg in the temp folder) is held open by another program.</summary>
     <Fact>

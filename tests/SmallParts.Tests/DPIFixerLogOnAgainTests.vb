@@ -3,11 +3,11 @@ Imports Xunit
 Imports Gallanex.Custom.DPIFixer
 
 ''' <summary>
-''' 030 DPIFixer (issue 79): logged off and on again in the same session, the plug-in still gives the windows that
+''' 030 DPIFixer: logged off and on again in the same session, the plug-in still gives the windows that
 ''' open its layout font (its window watch, taken down at logoff, was set up only at load, so after the second logon
 ''' no window was adjusted).
 ''' </summary>
-Public Class DPIFixerMends79Tests
+Public Class DPIFixerLogOnAgainTests
 
     <Fact>
     Public Sub AfterLogOffAndOnNewWindowsStillGetTheLayoutFont()

@@ -2,11 +2,11 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' 082 Exporter's CSV export (issue 83): a contact's accented letters reach the file as written (they became
+''' 082 Exporter's CSV export: a contact's accented letters reach the file as written (they became
 ''' question marks), and a rich-text field whose picture group runs to the end of the text is written as its text
 ''' (reading past the end threw, and the field went to a fragment file).
 ''' </summary>
-Public Class ExporterMends83Tests
+Public Class ExporterCsvTextTests
 
     ''' <summary>Logs on to the data file as the existing Exporter test does and exports CONTACT to CSV.</summary>
     Private Shared Function ExportContacts(ByVal Data As String) As String()

@@ -3,10 +3,10 @@ Imports System.Linq
 Imports Xunit
 
 ''' <summary>
-''' 063's plug-in builder (issue 81): when the chosen language's project template is missing, the wizard tells so and
+''' 063's plug-in builder: when the chosen language's project template is missing, the wizard tells so and
 ''' stays open; it no longer goes on to rebuild an empty solution and report the plug-in created (offering to debug it).
 ''' </summary>
-Public Class PluginBuilderMends81Tests
+Public Class PluginBuilderMissingTemplateTests
 
     Private Shared Function AllButtons(ByVal c As Control) As IEnumerable(Of Button)
         Return c.Controls.OfType(Of Button)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(x) AllButtons(x)))
