@@ -3,12 +3,12 @@ Imports Xunit
 Imports OutlookMail = Microsoft.Office.Interop.Outlook.MailItem
 
 ''' <summary>
-''' Issue 99's mends of DocEngine's e-mail (the built 013 copy of Email), sent through Outlook (the
+''' DocEngine's e-mail (the built 013 copy of Email), sent through Outlook (the
 ''' Outlook stand-in, which keeps the messages sent). They run apart from the other tests, so that
 ''' no other test's mail comes between them and the stand-in's list (ReportEmailTests reads it too).
 ''' </summary>
 <Collection("DocEngine mails")>
-Public Class DocEngineMends99Tests
+Public Class DocEngineEmailTests
 
     ''' <summary>With separate e-mails on, each address of the To list gets its own message (only the first got one).</summary>
     <Fact>
@@ -39,7 +39,7 @@ Public Class DocEngineMends99Tests
     End Sub
 End Class
 
-''' <summary>The tests of DocEngineMends99Tests, run after the others and one at a time.</summary>
+''' <summary>The tests of DocEngineEmailTests, run after the others and one at a time.</summary>
 <CollectionDefinition("DocEngine mails", DisableParallelization:=True)>
 Public Class DocEngineMailsCollection
 End Class

@@ -3,9 +3,9 @@ Imports Gallanex.Common.DocEngine
 Imports Xunit
 
 ''' <summary>
-''' Issue 99's mends of DocEngine's HTML preview and document-name dialog (the built 013 copies).
+''' DocEngine's HTML preview and document-name dialog (the built 013 copies).
 ''' </summary>
-Public Class DocEnginePrintMends99Tests
+Public Class DocEnginePrintTests
 
     ''' <summary>The HTML the preview's editor shows (read late bound: the tests do not name the editor's type).</summary>
     Private Shared Function Shown(ByVal Preview As Form) As String

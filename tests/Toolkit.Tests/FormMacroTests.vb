@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Gallanex.Common.Toolkit
 Imports Xunit
 
-Public Class FormMacroMends83Tests
+Public Class FormMacroTests
 
     ''' <summary>
     ''' A macro recorded and not yet saved outlives the form's next activation: Play repeats it.

@@ -3,10 +3,10 @@ Imports Gallanex.Common.DocEngine
 Imports Xunit
 
 ''' <summary>
-''' Issue 99's mends of MergeDocuments (the built 013 copy): the template merge of DocEngine on the sample
+''' MergeDocuments (the built 013 copy): the template merge of DocEngine on the sample
 ''' database, logged on as Alex Reed.
 ''' </summary>
-Public Class MergeDocumentsMends99Tests
+Public Class MergeDocumentsTests
 
     ''' <summary>A folder of its own holding the template Text as letter.htm, and the preferences kept there.</summary>
     Private Shared Function NewTemplate(ByVal Text As String, ByRef Preferences As PreferencesDataSet) As String

@@ -2,7 +2,7 @@ Imports DevExpress.XtraReports.UI
 Imports Gallanex.Common.Reporting
 Imports Xunit
 
-Public Class ReportCreateMends81Tests
+Public Class ReportCreateTests
 
     ''' <summary>
     ''' A 1-to-many report made from a wizard's tables whose child table (History under Contact) is grouped by a

@@ -4,7 +4,7 @@ Imports Gallanex.Common.Reporting
 Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
 Imports Xunit
 
-Public Class ReportDesignerTablesMends81Tests
+Public Class ReportDesignerTablesTests
 
     ''' <summary>
     ''' A table the designer's report already holds twice (CONTACT, and CONTACT again under the alias CONTACT1,

@@ -4,7 +4,7 @@ Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
 Imports Janus.Windows.GridEX
 Imports Xunit
 
-Public Class ReportFormsMendsTests
+Public Class ReportFormsTests
 
     ''' <summary>A condition of the criteria panel's filter editor (a grid condition, as the editor hands it on).</summary>
     Private Class Condition

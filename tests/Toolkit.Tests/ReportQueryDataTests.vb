@@ -6,7 +6,7 @@ Imports Xunit
 ''' Reporting's report data on the sample database through ACT!'s OLE DB provider: a report's filter joins a query
 ''' that sorts, and a table read without a query keeps the table's own key.
 ''' </summary>
-Public Class ReportExportMendsTests
+Public Class ReportQueryDataTests
 
     ''' <summary>A report whose query ends in ORDER BY, run with a filter (as a subreport's script sets it), prints the filtered rows.</summary>
     <Fact>

@@ -4,7 +4,7 @@ Imports Gallanex.Common.Reporting.Gallanex.ReportDesigner
 Imports Xunit
 
 ''' <summary>Report runs on the sample database whose query has an OR, a GROUP BY or an ORDER BY.</summary>
-Public Class ReportRunMendsTests
+Public Class ReportRunTests
 
     ''' <summary>
     ''' A report run for one contact (as DocEngine's Reports runs it for the current contact) whose query's WHERE has an

@@ -6,7 +6,7 @@ Imports Gallanex.Common.Reporting
 Imports ObjectNamed = Gallanex.Common.Utilities.Objects.ObjectNamed
 Imports Xunit
 
-Public Class ReportWizardLayoutMends81Tests
+Public Class ReportWizardLayoutTests
 
     ''' <summary>
     ''' A multi-column report made with the wizard, its columns filled down then across as the user chose

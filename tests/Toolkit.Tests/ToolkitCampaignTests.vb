@@ -8,7 +8,7 @@ Imports Xunit
 ''' The automation e-mail and campaign link dialogs on plain input (their OK buttons, as a user presses them) and the
 ''' SQL builder's Test on the connection string given.
 ''' </summary>
-Public Class ToolkitCampaignMendsTests
+Public Class ToolkitCampaignTests
 
     ''' <summary>
     ''' OK with the send-limit box cleared (record manager chosen as recipient) asks for a limit and keeps the
@@ -73,7 +73,7 @@ Public Class ToolkitCampaignMendsTests
     Public Sub BuildSqlTestRunsOnTheConnectionStringGiven()
         Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
         Dim Other As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        File.WriteAllText(Other, File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(ToolkitCampaignMendsTests).Assembly.Location), "sample.xml")).Replace("<FullName>Lee Carter</FullName>", "<FullName>Lee Carter-Other</FullName>"))
+        File.WriteAllText(Other, File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(ToolkitCampaignTests).Assembly.Location), "sample.xml")).Replace("<FullName>Lee Carter</FullName>", "<FullName>Lee Carter-Other</FullName>"))
         Dim Connection As String = "Provider=ACTOLEDB2.1;Data Source=" & Other & ";User ID=Alex Reed;Password="
         Using Builder As New frmBuildSQL(App, App.ActFramework, Connection, "SELECT CONTACT FROM CONTACT")
             Builder.Show()

@@ -6,7 +6,7 @@ Imports Xunit
 ''' Toolkit's math functions on the sample database: a formula naming another table's field no longer spins its
 ''' field loop for ever, and an integer result field takes a fractional result over a stored value above 32767.
 ''' </summary>
-Public Class ToolkitMathMendsTests
+Public Class ToolkitMathTests
 
     ''' <summary>The sample database with a Number field "Visits" on the contacts, the user's own record holding 40000.</summary>
     Friend Shared Function Logon() As Act.UI.ActApplication

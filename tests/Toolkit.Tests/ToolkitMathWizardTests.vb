@@ -6,11 +6,11 @@ Imports Xunit
 ''' <summary>
 ''' The formula wizard (the formula editor's Wizard): choosing to set the field to another field's value builds a SetValue.
 ''' </summary>
-Public Class ToolkitMathWizardMendsTests
+Public Class ToolkitMathWizardTests
 
     <Fact>
     Public Sub TheWizardSetsTheFieldToAnotherFieldsValue()
-        Dim App = ToolkitMathMendsTests.Logon()
+        Dim App = ToolkitMathTests.Logon()
         Try
             Using Wizard As New frmMathWizard(App, App.ActFramework, ACTData.ACTTableName.Contact, "Contact", Nothing, 0)
                 Dim Another = CType(CampaignTests.Part(Wizard, "RadioButton2"), RadioButton)
