@@ -1,7 +1,7 @@
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
-Public Class DateStringsMends81Tests
+Public Class DateStringsTests
 
     <Fact>
     Public Sub Years_and_months_ahead_count_whole_months()

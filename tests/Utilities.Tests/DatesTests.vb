@@ -3,7 +3,7 @@ Imports System.Threading
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
-Public Class DatesMends81Tests
+Public Class DatesTests
 
     <Fact>
     Public Sub Past_runs_to_the_end_of_yesterday()

@@ -1,7 +1,7 @@
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
-Public Class TextCardsAndScriptsMends83Tests
+Public Class TextCardsAndScriptsTests
 
     <Fact>
     Public Sub StripNonNumeric_keeps_the_decimal_point_after_a_thousands_comma()

@@ -1,7 +1,7 @@
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
-Public Class UtilitiesMendsTests
+Public Class UtilitiesTests
 
     <Fact>
     Public Sub SelectDistinct_of_a_number_column_with_a_null()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Gallanex.Common.Utilities
 Imports Xunit
 
-Public Class ZipUtilMends83Tests
+Public Class ZipUtilTests
 
     ''' <summary>
     ''' Unzipping with Rename into a folder not named Gallanex, a LastWrite sibling left by an
