@@ -4,7 +4,7 @@ Imports System.Text
 ''' <summary>
 ''' The log of one e-mail send (Email.SendEmailviaSMTP writes each step to it). It keeps the lines in
 ''' memory (Text) and, when a file name is given, writes them to that file too.
-''' No folder of the first commit holds this class; Email and the automation's test e-mail call it.
+''' No folder holds this class; Email and the automation's test e-mail call it.
 ''' </summary>
 Public Class EmailLogFile
     Private ReadOnly _fileName As String

@@ -7,7 +7,7 @@ Imports Microsoft.Win32.TaskScheduler
 ''' scheduler as a task that starts the scheduler helper in Plugins with the automation's type, the
 ''' database, the (encrypted) user and password and the automation's ID, the same arguments the
 ''' campaign editor gives it.
-''' No folder of the first commit holds this control; usrReportOptions and frmCampaignEditor use it.
+''' No folder holds this control; usrReportOptions and frmCampaignEditor use it.
 ''' </summary>
 Public Class usrTaskScheduleOptions
     Inherits System.Windows.Forms.UserControl

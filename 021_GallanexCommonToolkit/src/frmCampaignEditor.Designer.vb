@@ -1,6 +1,6 @@
 ' The designer half of frmCampaignEditor (written: no folder holds its InitializeComponent): the controls its
 ' code uses, created, named and placed in a plain layout (ribbon, lookup, action tabs, update and run options,
-' the e-mail editor, the field list), with its handlers attached; images are blank (not in the first commit).
+' the e-mail editor, the field list), with its handlers attached; images are blank (the originals are missing).
 Partial Public Class frmCampaignEditor
     Inherits System.Windows.Forms.Form
 

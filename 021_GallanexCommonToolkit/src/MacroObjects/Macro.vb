@@ -5,7 +5,7 @@ Namespace MacroObjects
     ''' <summary>
     ''' A recorded macro: the steps (clicks and typed text) a MacroRecorder saw on a form, which it
     ''' plays back on a form with the same controls, saves to a file and loads again (MacroRecorder.LoadMacro).
-    ''' No folder of the first commit holds this class; FormMacro calls these members.
+    ''' No folder holds this class; FormMacro calls these members.
     ''' </summary>
     Public Class Macro
         Implements IDisposable

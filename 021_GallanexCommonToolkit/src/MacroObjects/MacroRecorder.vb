@@ -5,7 +5,7 @@ Namespace MacroObjects
     ''' <summary>
     ''' Records a macro on a form: between BeginRecording and StopRecording, every click on a control of
     ''' the form and every text typed into a text box or combo box becomes a step of the Macro.
-    ''' No folder of the first commit holds this class; FormMacro calls these members.
+    ''' No folder holds this class; FormMacro calls these members.
     ''' </summary>
     Public Class MacroRecorder
         Private ReadOnly _form As Control

@@ -6,8 +6,8 @@ namespace DevExpress.Utils
     {
         private readonly System.Collections.Generic.Dictionary<int, string> keys = new System.Collections.Generic.Dictionary<int, string>();
 
-        /// <summary>Names the image at the index. An image the form's resources don't hold (the first commit
-        /// has none) is a blank placeholder.</summary>
+        /// <summary>Names the image at the index. An image the form's resources don't hold (the originals are
+        /// missing) is a blank placeholder.</summary>
         public void SetKeyName(int index, string name)
         {
             while (Count <= index) Add(new System.Drawing.Bitmap(16, 16));

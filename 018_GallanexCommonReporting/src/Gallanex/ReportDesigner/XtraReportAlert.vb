@@ -3,7 +3,7 @@ Namespace Gallanex.ReportDesigner
     ''' The report an alert prints (Report.CreateAlert and the Alert... band and field builders make
     ''' it; the views load one with LoadLayout). It is a report of this suite like XtraReportACT, with
     ''' the same saved properties (database, path, security, where it may run).
-    ''' No folder of the first commit holds this class.
+    ''' No folder holds this class.
     ''' </summary>
     Public Class XtraReportAlert
         Inherits XtraReportACT
