@@ -491,7 +491,7 @@ Partial Class frmDesignerMobile
             List.Items.Clear()
             If Not IO.Directory.Exists(Folder) Then Exit Sub
             For Each Info As IO.FileInfo In New IO.DirectoryInfo(Folder).GetFiles(Pattern)
-                If String.Equals(IO.Path.GetFileName(CStr(CurrentFile & "")), Info.Name, StringComparison.OrdinalIgnoreCase) Then
+                If String.Equals(IO.Path.GetFileName(CurrentFile & ""), Info.Name, StringComparison.OrdinalIgnoreCase) Then
                     List.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(Info.Name, 2))
                 Else
                     List.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(Info.Name, 1))
@@ -526,7 +526,7 @@ Partial Class frmDesignerMobile
 
     Private Function SelectedLayoutFile(ByVal List As DevExpress.XtraEditors.ImageListBoxControl, ByVal Folder As String) As String
         If List.SelectedItem Is Nothing Then Return String.Empty
-        Return IO.Path.Combine(Folder, CType(List.SelectedItem.Value, Object).ToString)
+        Return IO.Path.Combine(Folder, List.SelectedItem.Value.ToString)
     End Function
 
     ''' <summary>
@@ -770,7 +770,7 @@ Partial Class frmDesignerMobile
     Private Sub uiBtnSetDefaultForms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSetDefaultForms.Click
         Try
             If Me.lstBoxDataDLYFiles.SelectedItem Is Nothing Then Exit Sub
-            Dim FileName As String = CType(Me.lstBoxDataDLYFiles.SelectedItem.Value, Object).ToString
+            Dim FileName As String = Me.lstBoxDataDLYFiles.SelectedItem.Value.ToString
             Select Case EntityViewMode
                 Case GallanexEnumorators.EntityViewMode.TabMode
                     Select Case EntityTabMode
@@ -801,7 +801,7 @@ Partial Class frmDesignerMobile
     Private Sub uiBtnRemoveForms_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnRemoveForms.Click
         Try
             If Me.lstBoxDataDLYFiles.SelectedItem Is Nothing Then Exit Sub
-            Dim FileName As String = CType(Me.lstBoxDataDLYFiles.SelectedItem.Value, Object).ToString
+            Dim FileName As String = Me.lstBoxDataDLYFiles.SelectedItem.Value.ToString
             If MessageBox.Show("Are you sure you want to remove '" & FileName & "' ?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                 Dim FullName As String = IO.Path.Combine(PreferencesEntity.PreferenceFolderShared, FileName)
                 If IO.File.Exists(FullName) Then IO.File.Delete(FullName)

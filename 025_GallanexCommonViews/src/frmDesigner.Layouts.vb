@@ -78,7 +78,7 @@ Partial Public Class frmDesigner
             List.Items.Clear()
             If Not IO.Directory.Exists(Folder) Then Exit Sub
             For Each Info As IO.FileInfo In New IO.DirectoryInfo(Folder).GetFiles(Pattern)
-                If String.Equals(IO.Path.GetFileName(CStr(CurrentFile & "")), Info.Name, StringComparison.OrdinalIgnoreCase) Then
+                If String.Equals(IO.Path.GetFileName(CurrentFile & ""), Info.Name, StringComparison.OrdinalIgnoreCase) Then
                     List.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(Info.Name, 2))
                 Else
                     List.Items.Add(New DevExpress.XtraEditors.Controls.ImageListBoxItem(Info.Name, 1))
@@ -92,7 +92,7 @@ Partial Public Class frmDesigner
 
     Private Function SelectedLayoutFile(ByVal List As DevExpress.XtraEditors.ImageListBoxControl, ByVal Folder As String) As String
         If List.SelectedItem Is Nothing Then Return String.Empty
-        Return IO.Path.Combine(Folder, CType(List.SelectedItem.Value, Object).ToString)
+        Return IO.Path.Combine(Folder, List.SelectedItem.Value.ToString)
     End Function
 
     ''' <summary>
