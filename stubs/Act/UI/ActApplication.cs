@@ -52,7 +52,7 @@ namespace Act.UI
         /// <summary>The text of the centre panel of the main window's status bar (the host sets it; empty until then).</summary>
         public string StatusBarTextCenter { get; set; } = "";
 
-        public string CurrentViewName { get { ActView v = CurrentView as ActView; return v == null ? "" : v.ViewName; } }
+        public string CurrentViewName { get { ActView v = CurrentView; return v == null ? "" : v.ViewName; } }
 
         public UIResourceManager UIResourceManager { get; private set; }
         public UIDashboardManager UIDashboardManager { get; private set; }

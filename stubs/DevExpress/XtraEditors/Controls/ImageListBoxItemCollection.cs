@@ -9,7 +9,7 @@ namespace DevExpress.XtraEditors.Controls
 
         public ImageListBoxItemCollection(ImageListBoxControl owner) : base(owner) { this.owner = owner; }
 
-        private System.Windows.Forms.ListBox.ObjectCollection List { get { return ((System.Windows.Forms.ListBox)owner).Items; } }
+        private System.Windows.Forms.ListBox.ObjectCollection List { get { return owner.Items; } }
 
         /// <summary>Adds an item of the value, showing the image at that index; returns its index.</summary>
         public int Add(object value, int imageIndex) { return List.Add(new ImageListBoxItem(value, imageIndex)); }
