@@ -37,4 +37,31 @@ Public Class MacroTests
             form.Close()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A saved macro loads back; a macro file that holds anything but macro steps is refused before the
+    ''' formatter builds what it names.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedMacroLoadsAndOtherContentIsRefused()
+        Dim path = IO.Path.GetTempFileName()
+        Try
+            Using form As New Form()
+                Dim recorder As New MacroObjects.MacroRecorder(form)
+                recorder.BeginRecording()
+                Dim saved = recorder.StopRecording()
+                saved.Steps.Add(New MacroObjects.Macro.MacroStep With {.ControlName = "TextBox1", .Action = "Text", .Value = "Hello"})
+                saved.Save(path)
+                Assert.Equal("Hello", recorder.LoadMacro(path).Steps(0).Value)
+
+                Using fs As New IO.FileStream(path, IO.FileMode.Create)
+                    Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                    bf.Serialize(fs, New Collections.ArrayList From {"Hello"})
+                End Using
+                Assert.Throws(Of Runtime.Serialization.SerializationException)(Function() recorder.LoadMacro(path))
+            End Using
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
 End Class
