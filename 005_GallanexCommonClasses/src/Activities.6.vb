@@ -228,7 +228,7 @@ Partial Public Class Activities
             ' 1=shared
             If ShowPrivate Then
             Else
-                ActivityFilterCriteria.Add(New ActivityComparisonFilterCriteria(New ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.SharedState), Act.Framework.ComparisonFilterCriteria.Operation.Equals, 0))
+                ActivityFilterCriteria.Add(New ActivityComparisonFilterCriteria(New ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.SharedState), Act.Framework.ComparisonFilterCriteria.Operation.Equals, 1))
             End If
 
             ' When this is False, no criterion is added, so timed and timeless activities are
