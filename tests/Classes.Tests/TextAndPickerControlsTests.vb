@@ -40,4 +40,13 @@ Public Class TextAndPickerControlsTests
         Assert.Equal("11", CStr(Field.GetValue(Item)))
     End Sub
 
+    ''' <summary>The e-mail link box gives the address it holds as its Value.</summary>
+    <Fact>
+    Sub TheEmailLinkBoxGivesItsAddressAsValue()
+        Using Box As New CustomControls.TextBoxLinkedGallanex
+            Box.Text = "lee@example.org"
+            Assert.Equal("lee@example.org", CStr(Box.Value))
+        End Using
+    End Sub
+
 End Class

@@ -44,9 +44,9 @@ Namespace CustomControls
 
         Public Property Value
             Get
-                ' An empty box gives Nothing rather than zero.
+                ' An empty box gives Nothing rather than an empty text.
                 If Me.Text <> String.Empty Then
-                    Return Convert.ToInt32(Me.Text)
+                    Return Me.Text
                 Else
                     Return Nothing
                 End If

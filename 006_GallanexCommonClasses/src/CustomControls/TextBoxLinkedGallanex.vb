@@ -40,13 +40,12 @@ Namespace CustomControls
         End Property
 
         ''' <summary>
-        ''' Non-empty text must parse as a 32-bit integer. Anything else, such as "12.5" or "abc",
-        ''' makes the getter throw. Empty text gives Nothing.
+        ''' Non-empty text, such as the e-mail address, is given as it is. Empty text gives Nothing.
         ''' </summary>
         Property Value As Object
             Get
                 If Text <> String.Empty Then
-                    Return Convert.ToInt32(Text)
+                    Return Text
                 End If
 
                 Return Nothing

@@ -42,23 +42,19 @@ Namespace CustomControls
             end get
         End Property
         ''' <summary>
-        ''' Returns the ACTProperty of the product as a <see cref="System.Int32" />
+        ''' Returns the ACTProperty, the e-mail address, as a <see cref="System.String" />
         ''' </summary>
-        Public Property Value() As Int32
+        Public Property Value() As String
             Get
-                ' Empty text reads as 0, so a blank box and an entered zero look the same to
-                ' callers.
+                ' Empty text reads as an empty string.
                 If Me.Text <> String.Empty Then
-                    ' Text such as "3.5" or "abc" throws FormatException, and "3000000000" throws
-                    ' OverflowException. Nothing here catches either.
-                    return Convert.ToInt32(Me.Text)
+                    return Me.Text
                 Else
-                    Return 0
+                    Return String.Empty
                 End If
             End Get
-            Set(ByVal value As Int32)
-                ' Writes the number as plain digits, so 42 becomes "42".
-                Me.Text = value.ToString
+            Set(ByVal value As String)
+                Me.Text = value
             End Set
         End Property
 
