@@ -522,6 +522,7 @@ Partial Public Class CustomSubEntity
 
             If cContactList IsNot Nothing Then
                 cEntityList = Nothing
+                Return cEntityList
             Else
                 ' With no contact list, every record matching the filters is returned.
                 cEntityList = EntityManager.GetCustomEntities(SortCriteria, FilterCriteria)

@@ -463,6 +463,7 @@ Partial Public Class CustomSubEntity
       Dim cl As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
       If Not cContactList Is Nothing Then
         cl = Nothing
+        Return cl
       Else
         ' All records are loaded only when no contact list is given.
         cl = EntityManager.GetCustomEntities(SortCriteria, FilterCriteria)

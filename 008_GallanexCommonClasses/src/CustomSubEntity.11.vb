@@ -81,6 +81,7 @@ Partial Public Class CustomSubEntity
 
       If Not cContactList Is Nothing Then
         cEntityList = Nothing
+        Return cEntityList
       Else
         cEntityList = EntityManager.GetCustomEntities(SortCriteria, FilterCriteria)
       End If

@@ -52,4 +52,15 @@ Public Class SubEntityTests
         Assert.Equal(Wanted.ID, Found(0).ID)
     End Sub
 
+    ''' <summary>A list of contacts has no sub-entity items: the contact-list lookup gives Nothing, without an error.</summary>
+    <Fact>
+    Sub AContactListLookupGivesNothing()
+        Dim Framework As Act.Framework.ActFramework = LogOn()
+        Dim Manager = ProjectsManager(Framework)
+        NewProject(Manager, "P-100")
+        Dim Contacts As Act.Framework.Contacts.ContactList = Framework.Contacts.GetContacts(Nothing)
+
+        Assert.Null(CustomSubEntity.GetEntityList(Manager, Contacts, Nothing, Nothing))
+    End Sub
+
 End Class
