@@ -68,7 +68,7 @@ Public Class frmDuplicateChildv10
         End Try
 
     End Sub
-    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles uiBtnSave.Click
+    Private Sub btnOK_Click(sender As Object, e As EventArgs)
         If CustomSubEntity.isGoodCustomTableName(txtDisplayName.Text) = False Then Exit Sub
         CreateNewTable(txtDisplayName.Text)
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -265,9 +265,8 @@ Public Class frmDuplicateChildv10
             Global.Gallanex.Common.Utilities.LogError.Write(ex, "uiBtnSave_Click")
         End Try
 
-        ' Finally closes the form.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-        Me.Close()
+        ' Finally creates the table and closes the form.
+        btnOK_Click(sender, e)
     End Sub
 
     Private Sub chkContacts_CheckedChanged(sender As Object, e As EventArgs) Handles chkContacts.CheckedChanged, chkCompanies.CheckedChanged, chkGroups.CheckedChanged, chkOpps.CheckedChanged

@@ -150,10 +150,10 @@ Public Class frmDuplicateChildv10
 
 
     ''' <summary>
-    ''' Both this method and uiBtnSave_Click handle uiBtnSave.Click, so one click runs both and each
-    ''' sets DialogResult and calls Close.
+    ''' uiBtnSave_Click calls this once its checks pass; it creates the table, sets DialogResult and
+    ''' calls Close.
     ''' </summary>
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uiBtnSave.Click
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' An invalid name leaves the dialog open without creating anything.
         If CustomSubEntity.isGoodCustomTableName(txtDisplayName.Text) = False Then
@@ -389,9 +389,7 @@ Public Class frmDuplicateChildv10
             Utilities.LogError.Write(ex, "uiBtnSave_Click")
         End Try
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-
-        Me.Close()
+        Me.btnOK_Click(sender, e)
 
     End Sub
 

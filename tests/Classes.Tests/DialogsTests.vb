@@ -237,4 +237,32 @@ Public Class DialogsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The copy dialog frmDuplicateChildv10 copies a table under a new name and tells the user so, not also that a
+    ''' table of that name already exists.
+    ''' </summary>
+    <Fact>
+    Sub CopyTableDialogV10CopiesTheTableWithoutCallingTheNameTaken()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Assert.NotNull(CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Dim Messages As New List(Of String)
+            Using Dialog As New frmDuplicateChildv10(App, App.ActFramework, NewPreferences(App))
+                WithHand(Sub() Dialog.ShowDialog(App),
+                         Sub(F)
+                             If F Is Dialog AndAlso F.Controls.Find("txtDisplayName", True)(0).Text = "" Then
+                                 F.Controls.Find("txtDisplayName", True)(0).Text = "Ventures"
+                                 F.BeginInvoke(New Action(Sub() CType(F.Controls.Find("uiBtnSave", True)(0), Button).PerformClick()))
+                             End If
+                         End Sub, Messages)
+            End Using
+
+            Assert.Contains(Messages, Function(M) M.Contains("Table duplicated"))
+            Assert.DoesNotContain(Messages, Function(M) M.Contains("already exist"))
+            Assert.NotNull(CustomSubEntity.GetCustomEntityDescriptor(App.ActFramework, "Ventures"))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
