@@ -157,6 +157,27 @@ Public Class ActivitiesTests
         End Using
     End Sub
 
+    ''' <summary>On a button bound to no record, a field in brackets in the regarding text takes the current contact's value.</summary>
+    <Fact>
+    Sub ActivityButtonFillsTheRegardingFieldsFromTheCurrentContact()
+        Dim Data As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), Data)
+        Using App As New Act.UI.ActApplication
+            App.Show()
+            App.Logon(Data, "Alex Reed", "")
+            Using Button As New CustomControls.ButtonActivityGallanex
+                Button.HostApplication = App
+                Button.HostFramework = App.ActFramework
+                Button.Activity_Type = "Call"
+                Button.Activity_Extended = True
+                Button.Activity_Regarding = "Call [Company]"
+                Button.Activity_Edit = False
+                Button.PerformClick()
+            End Using
+            Assert.Contains("Call Northwind Tools", Regardings(App.ActFramework.Activities.GetActivitiesForContact(App.ApplicationState.CurrentContact)))
+        End Using
+    End Sub
+
     ''' <summary>Duplicating a coming meeting schedules a second one of the same type, time, regarding, place and contacts, and returns it.</summary>
     <Fact>
     Sub DuplicatedActivityIsAnotherWithTheSameSettings()

@@ -509,9 +509,9 @@ Partial Public Class ButtonActivityGallanex
 
 #Region "Methods "
     ''' <summary>
-    ''' Replaces each LeftBracket-name-RightBracket token with that field's value from the current
-    ''' record. For example, "Call [Name]" reads the field "Name" from position 6 with length 4. Any
-    ''' exception returns String.Empty.
+    ''' Replaces each LeftBracket-name-RightBracket token with that field's value from CustomRecord:
+    ''' the current record, or the first contact of a contact list. For example, "Call [Name]" reads
+    ''' the field "Name" from position 6 with length 4. Any exception returns String.Empty.
     ''' </summary>
     Public Function MergeStringUsingBrackets(RawTextString As String, LeftBracket As String, RightBracket As String, CustomRecord As Object) As String
         Try
@@ -529,7 +529,7 @@ Partial Public Class ButtonActivityGallanex
                 If StartingBrackets <> -1 And EndingBrackets <> -1 Then
                     Dim tmpFieldName As String = RawTextString.Substring(StartingBrackets + LeftBracket.Length, EndingBrackets - StartingBrackets - RightBracket.Length)
                     Dim tmpFieldValue As String = String.Empty
-                    tmpFieldValue = getValueofCurrentRecord(tmpFieldName).ToString
+                    tmpFieldValue = getValueofCurrentRecord(tmpFieldName, CustomRecord).ToString
                     ' Replace changes every copy of the same token in one pass.
                     RawTextString = RawTextString.Replace(LeftBracket & tmpFieldName & RightBracket, tmpFieldValue)
                 Else
@@ -549,11 +549,15 @@ Partial Public Class ButtonActivityGallanex
 
     ''' <summary>
     ''' The field is found through the custom entity named by EntityName and read from
-    ''' EntityBindingSource.Current. When no descriptor is found or an error occurs, it returns
+    ''' EntityBindingSource.Current; given a contact list, it is the contact field read from the
+    ''' list's first contact. When no descriptor is found or an error occurs, it returns
     ''' String.Empty rather than Nothing.
     ''' </summary>
-    Private Function getValueofCurrentRecord(ByVal fldName As String) As Object
+    Private Function getValueofCurrentRecord(ByVal fldName As String, Optional ByVal CustomRecord As Object = Nothing) As Object
         Try
+            If TypeOf CustomRecord Is ContactList Then
+                Return Gallanex.Common.Classes.Contacts.GetContactFieldDescriptorByANY(fldName, HostFramework).GetValue(CType(CustomRecord, ContactList)(0))
+            End If
             Dim tmpEntityDescriptor As Object = Gallanex.Common.Classes.CustomSubEntity.GetCustomEntityDescriptor(HostFramework, EntityName)
             If tmpEntityDescriptor IsNot Nothing Then
                 Dim tmpFieldDescriptor As Act.Framework.CustomEntities.CustomEntityFieldDescriptor = Gallanex.Common.Classes.CustomSubEntity.GetFieldDescriptorByANYString(fldName, HostFramework.CustomEntities.GetSubEntityManager(Of Gallanex.Common.Classes.CustomSubEntityGallanex)(tmpEntityDescriptor))
