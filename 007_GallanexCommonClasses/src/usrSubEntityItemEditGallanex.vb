@@ -1101,7 +1101,7 @@ Public Class usrSubEntityItemEditGallanex
 
                                         iCalc = False
                                     End If
-                                    mathFormula = mathFormula.Replace("[" & sCFTable & "]", iValue)
+                                    mathFormula = FillFormulaValue(dRow, mathFormula, "[" & sCFTable & "]", iValue)
                             End Select
                         Loop
 
@@ -1411,7 +1411,7 @@ Public Class usrSubEntityItemEditGallanex
                                             Else
                                                 iCalc = False
                                             End If
-                                            mathFormula = mathFormula.Replace("[" & sCFTable & "]", iValue)
+                                            mathFormula = FillFormulaValue(dRow, mathFormula, "[" & sCFTable & "]", iValue)
                                     End Select
                                 Loop
 
@@ -1627,6 +1627,43 @@ Public Class usrSubEntityItemEditGallanex
         End Try
         Return True
 
+    End Function
+
+    ''' <summary>
+    ''' Puts a field's value in place of a placeholder of the formula. A Dynamic formula is compiled and run as
+    ''' code, so there the value goes in only as a value: inside a string literal of the formula as that
+    ''' literal's text, elsewhere as it is when it is empty, a number, a date or yes/no, else as a string
+    ''' literal. Its quotes are doubled, and other quotation marks and control characters are written as ChrW,
+    ''' so that it ends no literal and no line.
+    ''' </summary>
+    Private Shared Function FillFormulaValue(ByVal cRow As DataRow, ByVal mathFormula As String, ByVal placeholder As String, ByVal value As String) As String
+        If cRow("Dynamic") Is DBNull.Value OrElse Not CBool(cRow("Dynamic")) Then Return mathFormula.Replace(placeholder, value)
+        Dim text As New System.Text.StringBuilder
+        For Each ch As Char In value
+            If ch = """"c Then
+                text.Append("""""")
+            ElseIf ch = ChrW(&H201C) OrElse ch = ChrW(&H201D) OrElse ch = ChrW(&HFF02) OrElse Char.IsControl(ch) OrElse ch = ChrW(&H2028) OrElse ch = ChrW(&H2029) Then
+                text.Append(""" & ChrW(").Append(AscW(ch)).Append(") & """)
+            Else
+                text.Append(ch)
+            End If
+        Next
+        Dim literal As String = value
+        If Not (value = String.Empty OrElse IsNumeric(value) OrElse IsDate(value) OrElse Boolean.TryParse(value, Nothing)) Then literal = "(""" & text.ToString & """)"
+        Dim filled As New System.Text.StringBuilder
+        Dim inText As Boolean = False
+        Dim i As Integer = 0
+        Do While i < mathFormula.Length
+            If String.CompareOrdinal(mathFormula, i, placeholder, 0, placeholder.Length) = 0 Then
+                filled.Append(If(inText, text.ToString, literal))
+                i += placeholder.Length
+            Else
+                If mathFormula(i) = """"c OrElse mathFormula(i) = ChrW(&H201C) OrElse mathFormula(i) = ChrW(&H201D) OrElse mathFormula(i) = ChrW(&HFF02) Then inText = Not inText
+                filled.Append(mathFormula(i))
+                i += 1
+            End If
+        Loop
+        Return filled.ToString
     End Function
 
     Private Function GetMathResults(ByVal cRow As DataRow, ByVal txtexpression As String) As Object
