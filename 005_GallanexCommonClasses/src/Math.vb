@@ -1603,12 +1603,12 @@ Public Class Math
                             Case "DurationValue".ToUpper
                                 lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", (CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.DurationValue / 36000000000).ToString(System.Globalization.CultureInfo.InvariantCulture))
                             Case "Type".ToUpper
-                                lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Type.Name.ToString)
+                                lStrReturnFormula = FillCodeString(lStrReturnFormula, "[" + lFieldFullAliasOnOne + "]", CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Type.Name.ToString, lang)
                             Case "Details".ToUpper
                                 Using oRichTextBox As New System.Windows.Forms.RichTextBox
                                     oRichTextBox.Rtf = CType(cForm, frmSubEntityItemEditGallanexActivities).Activity.Details
 
-                                    lStrReturnFormula = lStrReturnFormula.Replace("[" + lFieldFullAliasOnOne + "]", oRichTextBox.Text)
+                                    lStrReturnFormula = FillCodeString(lStrReturnFormula, "[" + lFieldFullAliasOnOne + "]", oRichTextBox.Text, lang)
                                 End Using
                             Case Else
                                 Return String.Empty
@@ -1705,6 +1705,34 @@ Public Class Math
         End Try
 
 
+    End Function
+
+    ''' <summary>
+    ''' Puts a text value in place of a placeholder as a value, never as code: inside a string literal that the
+    ''' formula writes around the placeholder as that literal's escaped text, elsewhere as a string literal.
+    ''' </summary>
+    Private Shared Function FillCodeString(ByVal formula As String, ByVal placeholder As String, ByVal value As String, ByVal lang As String) As String
+        Dim literal As String = ToCodeStringLiteral(value, lang)
+        Dim text As String = If(literal.StartsWith("("), literal.Substring(2, literal.Length - 4), literal.Substring(1, literal.Length - 2))
+        Dim filled As New System.Text.StringBuilder
+        Dim inText As Boolean = False
+        Dim i As Integer = 0
+        Do While i < formula.Length
+            If String.CompareOrdinal(formula, i, placeholder, 0, placeholder.Length) = 0 Then
+                filled.Append(If(inText, text, literal))
+                i += placeholder.Length
+            Else
+                If lang = "C#" AndAlso inText AndAlso formula(i) = "\"c AndAlso i + 1 < formula.Length Then
+                    filled.Append(formula(i))
+                    i += 1
+                ElseIf formula(i) = """"c OrElse (lang <> "C#" AndAlso (formula(i) = ChrW(&H201C) OrElse formula(i) = ChrW(&H201D) OrElse formula(i) = ChrW(&HFF02))) Then
+                    inText = Not inText
+                End If
+                filled.Append(formula(i))
+                i += 1
+            End If
+        Loop
+        Return filled.ToString
     End Function
 
     Private Shared Function ToCodeStringLiteral(ByVal value As String, ByVal lang As String) As String
