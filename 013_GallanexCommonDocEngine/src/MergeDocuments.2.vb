@@ -243,9 +243,10 @@ Partial Public Class MergeDocuments
             xTemplate.CurrentDatabase = HostApplication.ActFramework.CurrentDatabase
             xTemplate.CurrentConnectionString = HostApplication.ActFramework.CurrentACTOLEDB2
 
-            ' Layouts whose SecurityRole value is above 5 are refused. The template is
+            Dim SecurityRole As Gallanex.Common.Reporting.Data.SecurityRoles = Gallanex.Common.Reporting.Data.GetMyRecordRole(HostFramework.CurrentACTOLEDB2, HostFramework.CurrentDatabase)
+            ' Layouts that need a higher security role than the user's are refused. The template is
             ' disposed because no form will take ownership of it.
-            If CInt(xTemplate.SecurityRole) > 5 Then
+            If xTemplate.SecurityRole > SecurityRole Then
 
                 MessageBox.Show("Can not modify this report." & vbCr & vbCr & "You need a higher security level.", "Impact Report Designer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 xTemplate.Dispose()
@@ -254,8 +255,6 @@ Partial Public Class MergeDocuments
 
             Try
                 Cursor.Current = Cursors.WaitCursor
-
-                Dim SecurityRole As Gallanex.Common.Reporting.Data.SecurityRoles = Gallanex.Common.Reporting.Data.GetMyRecordRole(HostFramework.CurrentACTOLEDB2, HostFramework.CurrentDatabase)
 
                 Dim ribbonForm As New Gallanex.Common.Reporting.frmReportDesigner(xTemplate)
 

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports Gallanex.Common.DocEngine
 Imports Xunit
 
@@ -60,6 +61,42 @@ Public Class MergeDocumentsTests
         Finally
             App.Close()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A report template that needs a higher security role than the user's is refused and not opened in the
+    ''' designer (the user's role was read but not compared: only templates above Administrator were refused).
+    ''' </summary>
+    <Fact>
+    Public Sub ReportTemplateAboveTheUsersRoleIsRefused()
+        ImpactReportDesignerTests.WatchOpeningReportWindows()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn(Sub(Data) Data.Elements("User").First().Element("Role").Value = "Standard")
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "de99-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Dim Template As String = Path.Combine(Folder, "Managers.repx")
+        Gallanex.Common.Reporting.Report.CreateReport("", Gallanex.Common.Reporting.ReportType.Table, "CONTACT", "SELECT CONTACT.CONTACT FROM [CONTACT]", "Sample", Template, "", "Alex Reed", Gallanex.Common.Reporting.Data.SecurityRoles.Manager, "Sales", True)
+        Dim Refused As Boolean = False
+        Dim Hand As New Timer With {.Interval = 150}
+        AddHandler Hand.Tick, Sub()
+                                  For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                      If F.Visible AndAlso F.GetType().FullName.Contains("MessageBox") Then
+                                          Refused = True
+                                          F.DialogResult = DialogResult.OK
+                                      End If
+                                  Next
+                              End Sub
+        Hand.Start()
+        Try
+            MergeDocuments.TemplateOpenWithReportDesigner(App, App.ActFramework, Template, Nothing, "", Nothing)
+        Finally
+            Hand.Stop()
+        End Try
+        Dim Designers As List(Of Gallanex.Common.Reporting.frmReportDesigner) = Application.OpenForms.OfType(Of Gallanex.Common.Reporting.frmReportDesigner).ToList()
+        Designers.ForEach(Sub(Designer) Designer.Dispose())
+        App.Close()
+        Directory.Delete(Folder, True)
+        Assert.Empty(Designers)
+        Assert.True(Refused)
     End Sub
 
 End Class
