@@ -271,7 +271,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                                                         ' Non-numeric input is quoted so the evaluator
                                                                         ' receives it as text. The quoted value comes from
                                                                         ' Text, not Value.
-                                                                        _Value = """" + sender.text + """"
+                                                                        _Value = ToFormulaTextLiteral(sender.text)
                                                                     Else
                                                                         _Value = Gallanex.Common.Utilities.Strings.StripNonNumeric(sender.text)
                                                                     End If
@@ -295,7 +295,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                                         Case Else
                                                             If sender.text Is Nothing = False Then
                                                                 If PreferencesNetwork.GetValue("MathFormula.StripNonNumeric") = "FALSE" Then
-                                                                    _Value = """" + sender.text + """"
+                                                                    _Value = ToFormulaTextLiteral(sender.text)
                                                                 Else
                                                                     _Value = Gallanex.Common.Utilities.Strings.StripNonNumeric(sender.text)
                                                                 End If
@@ -340,7 +340,7 @@ Partial Public Class frmSubEntityItemEditGallanex
                                                                     ' Record values that are not dates are quoted when
                                                                     ' not stripped. Contact, company and group values
                                                                     ' are inserted without quotes.
-                                                                    _Value = """" & oFieldDescriptor.GetValue(EntityBindingSource.Current) & """"
+                                                                    _Value = ToFormulaTextLiteral(oFieldDescriptor.GetValue(EntityBindingSource.Current))
                                                                 Else
                                                                     _Value = Gallanex.Common.Utilities.Strings.StripNonNumeric(oFieldDescriptor.GetValue(EntityBindingSource.Current))
                                                                 End If
@@ -403,5 +403,25 @@ Partial Public Class frmSubEntityItemEditGallanex
 
 #End Region
 
+
+    ''' <summary>
+    ''' Text as a string literal of the formula, which a Dynamic formula compiles and runs: a quotation mark
+    ''' in it, which would end the literal, is written as ChrW, so that the text stays a value.
+    ''' </summary>
+    Private Shared Function ToFormulaTextLiteral(ByVal value As Object) As String
+        Dim sb As New System.Text.StringBuilder("""")
+        Dim blnSplit As Boolean = False
+        For Each ch As Char In CStr(value)
+            If ch = """"c OrElse ch = ChrW(&H201C) OrElse ch = ChrW(&H201D) OrElse ch = ChrW(&HFF02) Then
+                sb.Append(""" & ChrW(").Append(AscW(ch)).Append(") & """)
+                blnSplit = True
+            Else
+                sb.Append(ch)
+            End If
+        Next
+        sb.Append(""""c)
+        If blnSplit Then Return "(" & sb.ToString & ")"
+        Return sb.ToString
+    End Function
 
 End Class
