@@ -15,5 +15,13 @@ namespace AI.Tests
             Assert.Equal("(c.[City] = 'O''Fallon' AND (c.[State] IN ('IL', 'MO') OR NOT (c.[Phone] IS NULL)) AND c.[Company] LIKE '%' || 'Tools' || '%')", sql);
             Assert.Equal(string.Empty, ConverterCriteriaToSql.Convert("  ", "c"));
         }
+
+        /// <summary>StartsWith becomes its LIKE; a function with no SQL mapping, such as Upper, is refused as unsupported.</summary>
+        [Fact]
+        public void StartsWithBecomesLikeAndAnUnmappedFunctionIsRefused()
+        {
+            Assert.Equal("c.[City] LIKE 'Spr' || '%'", ConverterCriteriaToSql.Convert("StartsWith([City], 'Spr')", "c"));
+            Assert.Throws<System.NotSupportedException>(() => ConverterCriteriaToSql.Convert("Upper([City]) = 'SPRINGFIELD'", "c"));
+        }
     }
 }

@@ -259,12 +259,15 @@ namespace Gallanex.AI.Reports
                 case FunctionOperatorType.Tanh:
                 case FunctionOperatorType.PadLeft:
                 case FunctionOperatorType.PadRight:
-                case FunctionOperatorType.StartsWith:
                 case FunctionOperatorType.ToInt:
                 case FunctionOperatorType.ToLong:
                 case FunctionOperatorType.ToFloat:
                 case FunctionOperatorType.ToDouble:
                 case FunctionOperatorType.ToDecimal:
+                    throw new NotSupportedException(
+                        $"Function '{op.OperatorType}' not supported in SQL conversion. Expression: {op}");
+
+                case FunctionOperatorType.StartsWith:
                     return $"{args[0]} LIKE {args[1]} || '%'";
 
                 case FunctionOperatorType.EndsWith:
