@@ -15,6 +15,8 @@ public class PromptRepository
 {
     private readonly string _filePath;
     private readonly AiMode? _modeFilter;
+    // The items of the other modes that a mode filter leaves out of Prompts, written back by Save().
+    private List<PromptItem> _otherModes = new List<PromptItem>();
     /// <summary>
     /// Replaced as a whole by every Load(), so callers should read it again after loading and not
     /// keep a reference to the old list.
@@ -325,11 +327,13 @@ public class PromptRepository
                 FullText = (string)x.Element("FullText")
             });
 
-        // With a mode filter, only items of that mode are kept in Prompts. Because Save() writes
-        // Prompts alone, saving a filtered repository overwrites the file with just that mode's
-        // items, and items of every other mode are dropped from disk.
+        // With a mode filter, only items of that mode are kept in Prompts; the items of every other
+        // mode are kept aside, so that Save() writes them back with Prompts.
         if (_modeFilter.HasValue)
+        {
+            _otherModes = items.Where(p => p.Mode != _modeFilter).ToList();
             items = items.Where(p => p.Mode == _modeFilter);
+        }
 
         // Prompts is replaced with a new list rather than refilled. Anything bound to the old
         // BindingList keeps showing stale data after Load() unless it rebinds to the new instance.
@@ -339,16 +343,17 @@ public class PromptRepository
 
    
     /// <summary>
-    /// Writes Prompts over the file as it stands in memory, including inactive items.
+    /// Writes Prompts over the file as it stands in memory, including inactive items, followed by
+    /// the items of the other modes that a mode filter left out at the last Load().
     /// </summary>
     public void Save()
     {
-        // The file is rebuilt from Prompts on every save instead of being merged with what is on
-        // disk, so the in-memory list is the whole truth at that moment. Element names and order
-        // must stay in step with what Load() reads.
+        // The file is rebuilt from Prompts (and the other modes' items as last loaded) on every save
+        // instead of being merged with what is on disk. Element names and order must stay in step
+        // with what Load() reads.
         var doc = new XDocument(
             new XElement("Items",
-                Prompts.Select(p =>
+                Prompts.Concat(_otherModes).Select(p =>
                     new XElement("Item",
                         new XElement("IsActive", p.IsActive),
                         new XElement("Mode", p.Mode.ToString()),
