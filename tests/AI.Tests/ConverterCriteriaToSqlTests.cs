@@ -14,6 +14,8 @@ namespace AI.Tests
 
             Assert.Equal("(c.[City] = 'O''Fallon' AND (c.[State] IN ('IL', 'MO') OR NOT (c.[Phone] IS NULL)) AND c.[Company] LIKE '%' || 'Tools' || '%')", sql);
             Assert.Equal(string.Empty, ConverterCriteriaToSql.Convert("  ", "c"));
+            // The report's own query passes no alias: its columns stand unqualified.
+            Assert.Equal("[City] = 'Paris'", ConverterCriteriaToSql.Convert("[City] = 'Paris'", null));
         }
 
         /// <summary>StartsWith becomes its LIKE; a function with no SQL mapping, such as Upper, is refused as unsupported.</summary>

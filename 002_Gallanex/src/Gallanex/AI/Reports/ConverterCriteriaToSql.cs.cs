@@ -8,7 +8,7 @@ namespace Gallanex.AI.Reports
 {
     /// <summary>
     /// Converts a DevExpress criteria string into a SQL condition that references the columns
-    /// through the given table alias. Any construct without a mapping throws NotSupportedException.
+    /// through the given table alias, or unqualified without one. Any construct without a mapping throws NotSupportedException.
     /// </summary>
     public static class ConverterCriteriaToSql
     {
@@ -46,10 +46,10 @@ namespace Gallanex.AI.Reports
                     return VisitFunction(f, alias);
 
                 // Closing brackets in the property name are doubled so that the identifier stays
-                // inside its brackets. For example, "a]b" with alias t becomes t.[a]]b].
+                // inside its brackets. For example, "a]b" with alias t becomes t.[a]]b], and [a]]b] with no alias.
                 case OperandProperty p:
                     // Column reference
-                    return $"{alias}.[{p.PropertyName?.Replace("]", "]]")}]";
+                    return $"{(string.IsNullOrEmpty(alias) ? "" : alias + ".")}[{p.PropertyName?.Replace("]", "]]")}]";
 
                 case OperandValue v:
                     return FormatValue(v.Value);
