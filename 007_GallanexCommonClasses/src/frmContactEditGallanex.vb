@@ -1486,7 +1486,7 @@ Public Class frmContactEditGallanex
                                     Else
                                         isTxtExpressionGood = False
                                     End If
-                                    txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & FieldFromFormula & "]", ThisValue)
+                                    txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & FieldFromFormula & "]", ThisValue)
                                 Case Is = ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
                                     isTxtExpressionGood = False
                                     txtexpression = txtexpression.Replace("[" & FieldFromFormula & "]", ThisValue)
@@ -1541,7 +1541,7 @@ Public Class frmContactEditGallanex
                                         End If
                                         isTxtExpressionGood = False
                                     End If
-                                    txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & FieldFromFormula & "]", ThisValue)
+                                    txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & FieldFromFormula & "]", ThisValue)
 
                             End Select
                         Loop
@@ -1674,7 +1674,7 @@ Public Class frmContactEditGallanex
                                             Else
                                                 isTxtExpressionGood = False
                                             End If
-                                            txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
+                                            txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
                                         Case Is = ACTData.GetTableName(ACTData.ACTTableName.TBL_COMPANY)
                                             Dim cCustomComFDTS As Act.Framework.Companies.CompanyFieldDescriptor = Companies.GetCompanyFieldDescriptorByANY(DTsField, HostFramework)
                                             If Not cCustomComFDTS Is Nothing Then
@@ -1707,7 +1707,7 @@ Public Class frmContactEditGallanex
                                             Else
                                                 isTxtExpressionGood = False
                                             End If
-                                            txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
+                                            txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
                                         Case Is = ACTData.GetTableName(ACTData.ACTTableName.TBL_GROUP)
                                             Dim cCustomGroupFDTS As Act.Framework.Groups.GroupFieldDescriptor = Groups.GetGroupFieldDescriptorByANY(DTsField, HostFramework)
                                             If Not cCustomGroupFDTS Is Nothing Then
@@ -1740,7 +1740,7 @@ Public Class frmContactEditGallanex
                                             Else
                                                 isTxtExpressionGood = False
                                             End If
-                                            txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
+                                            txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
                                         Case Else
                                             Dim isParentEntityField As Boolean = False
                                             Dim cCustomCustomFDTS As CustomEntityFieldDescriptor = CustomSubEntity.GetFieldDescriptorByAlias(DTsField, EntityManager)
@@ -1832,7 +1832,7 @@ Public Class frmContactEditGallanex
                                             Else
                                                 isTxtExpressionGood = False
                                             End If
-                                            txtexpression = FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
+                                            txtexpression = usrSubEntityItemEditGallanex.FillFormulaValue(drFormula, txtexpression, "[" & LocateDataField & "]", ThisValue)
                                     End Select
 
                                 Loop
@@ -2067,42 +2067,6 @@ Public Class frmContactEditGallanex
         End Try
 
         Return True
-    End Function
-    ''' <summary>
-    ''' Puts a field's value in place of a placeholder of the formula. A Dynamic formula is compiled and run as
-    ''' code, so there the value goes in only as a value: inside a string literal of the formula as that
-    ''' literal's text, elsewhere as it is when it is empty, a number, a date or yes/no, else as a string
-    ''' literal. Its quotes are doubled, and other quotation marks and control characters are written as ChrW,
-    ''' so that it ends no literal and no line.
-    ''' </summary>
-    Private Shared Function FillFormulaValue(ByVal cRow As System.Data.DataRow, ByVal txtexpression As String, ByVal placeholder As String, ByVal value As String) As String
-        If cRow("Dynamic") Is System.DBNull.Value OrElse Not CBool(cRow("Dynamic")) Then Return txtexpression.Replace(placeholder, value)
-        Dim text As New System.Text.StringBuilder
-        For Each ch As Char In value
-            If ch = """"c Then
-                text.Append("""""")
-            ElseIf ch = ChrW(&H201C) OrElse ch = ChrW(&H201D) OrElse ch = ChrW(&HFF02) OrElse Char.IsControl(ch) OrElse ch = ChrW(&H2028) OrElse ch = ChrW(&H2029) Then
-                text.Append(""" & ChrW(").Append(AscW(ch)).Append(") & """)
-            Else
-                text.Append(ch)
-            End If
-        Next
-        Dim literal As String = value
-        If Not (value = String.Empty OrElse IsNumeric(value) OrElse IsDate(value) OrElse Boolean.TryParse(value, Nothing)) Then literal = "(""" & text.ToString & """)"
-        Dim filled As New System.Text.StringBuilder
-        Dim inText As Boolean = False
-        Dim i As Integer = 0
-        Do While i < txtexpression.Length
-            If String.CompareOrdinal(txtexpression, i, placeholder, 0, placeholder.Length) = 0 Then
-                filled.Append(If(inText, text.ToString, literal))
-                i += placeholder.Length
-            Else
-                If txtexpression(i) = """"c OrElse txtexpression(i) = ChrW(&H201C) OrElse txtexpression(i) = ChrW(&H201D) OrElse txtexpression(i) = ChrW(&HFF02) Then inText = Not inText
-                filled.Append(txtexpression(i))
-                i += 1
-            End If
-        Loop
-        Return filled.ToString
     End Function
 
     Private Function GetMathResults(ByVal cRow As System.Data.DataRow, ByVal txtexpression As String) As Object

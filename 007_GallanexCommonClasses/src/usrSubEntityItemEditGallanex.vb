@@ -1636,7 +1636,7 @@ Public Class usrSubEntityItemEditGallanex
     ''' literal. Its quotes are doubled, and other quotation marks and control characters are written as ChrW,
     ''' so that it ends no literal and no line.
     ''' </summary>
-    Private Shared Function FillFormulaValue(ByVal cRow As DataRow, ByVal mathFormula As String, ByVal placeholder As String, ByVal value As String) As String
+    Friend Shared Function FillFormulaValue(ByVal cRow As DataRow, ByVal mathFormula As String, ByVal placeholder As String, ByVal value As String) As String
         If cRow("Dynamic") Is DBNull.Value OrElse Not CBool(cRow("Dynamic")) Then Return mathFormula.Replace(placeholder, value)
         Dim text As New System.Text.StringBuilder
         For Each ch As Char In value
