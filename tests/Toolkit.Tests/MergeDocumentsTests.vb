@@ -65,7 +65,7 @@ Public Class MergeDocumentsTests
 
     ''' <summary>
     ''' A report template that needs a higher security role than the user's is refused and not opened in the
-    ''' designer (the user's role was read but not compared: only templates above Administrator were refused).
+    ''' designer.
     ''' </summary>
     <Fact>
     Public Sub ReportTemplateAboveTheUsersRoleIsRefused()
