@@ -405,23 +405,14 @@ Partial Public Class frmSubEntityItemEditGallanex
 
 
     ''' <summary>
-    ''' Text as a string literal of the formula, which a Dynamic formula compiles and runs: a quotation mark
-    ''' in it, which would end the literal, is written as ChrW, so that the text stays a value.
+    ''' Text as a string literal of the formula, which a Dynamic formula compiles and runs, written by
+    ''' usrSubEntityItemEditGallanex.FormulaLiteralText so that the text stays a value; in parentheses where
+    ''' that text had to change.
     ''' </summary>
     Private Shared Function ToFormulaTextLiteral(ByVal value As Object) As String
-        Dim sb As New System.Text.StringBuilder("""")
-        Dim blnSplit As Boolean = False
-        For Each ch As Char In CStr(value)
-            If ch = """"c OrElse ch = ChrW(&H201C) OrElse ch = ChrW(&H201D) OrElse ch = ChrW(&HFF02) Then
-                sb.Append(""" & ChrW(").Append(AscW(ch)).Append(") & """)
-                blnSplit = True
-            Else
-                sb.Append(ch)
-            End If
-        Next
-        sb.Append(""""c)
-        If blnSplit Then Return "(" & sb.ToString & ")"
-        Return sb.ToString
+        Dim text As String = usrSubEntityItemEditGallanex.FormulaLiteralText(CStr(value))
+        If text = CStr(value) Then Return """" & text & """"
+        Return "(""" & text & """)"
     End Function
 
 End Class

@@ -1633,11 +1633,34 @@ Public Class usrSubEntityItemEditGallanex
     ''' Puts a field's value in place of a placeholder of the formula. A Dynamic formula is compiled and run as
     ''' code, so there the value goes in only as a value: inside a string literal of the formula as that
     ''' literal's text, elsewhere as it is when it is empty, a number, a date or yes/no, else as a string
-    ''' literal. Its quotes are doubled, and other quotation marks and control characters are written as ChrW,
-    ''' so that it ends no literal and no line.
+    ''' literal, written by FormulaLiteralText.
     ''' </summary>
     Friend Shared Function FillFormulaValue(ByVal cRow As DataRow, ByVal mathFormula As String, ByVal placeholder As String, ByVal value As String) As String
         If cRow("Dynamic") Is DBNull.Value OrElse Not CBool(cRow("Dynamic")) Then Return mathFormula.Replace(placeholder, value)
+        Dim text As String = FormulaLiteralText(value)
+        Dim literal As String = value
+        If Not (value = String.Empty OrElse IsNumeric(value) OrElse IsDate(value) OrElse Boolean.TryParse(value, Nothing)) Then literal = "(""" & text & """)"
+        Dim filled As New System.Text.StringBuilder
+        Dim inText As Boolean = False
+        Dim i As Integer = 0
+        Do While i < mathFormula.Length
+            If String.CompareOrdinal(mathFormula, i, placeholder, 0, placeholder.Length) = 0 Then
+                filled.Append(If(inText, text, literal))
+                i += placeholder.Length
+            Else
+                If mathFormula(i) = """"c OrElse mathFormula(i) = ChrW(&H201C) OrElse mathFormula(i) = ChrW(&H201D) OrElse mathFormula(i) = ChrW(&HFF02) Then inText = Not inText
+                filled.Append(mathFormula(i))
+                i += 1
+            End If
+        Loop
+        Return filled.ToString
+    End Function
+
+    ''' <summary>
+    ''' A value as the text of a formula's string literal: its quotes are doubled, and other quotation marks and
+    ''' control characters are written as ChrW, so that it ends no literal and no line.
+    ''' </summary>
+    Friend Shared Function FormulaLiteralText(ByVal value As String) As String
         Dim text As New System.Text.StringBuilder
         For Each ch As Char In value
             If ch = """"c Then
@@ -1648,22 +1671,7 @@ Public Class usrSubEntityItemEditGallanex
                 text.Append(ch)
             End If
         Next
-        Dim literal As String = value
-        If Not (value = String.Empty OrElse IsNumeric(value) OrElse IsDate(value) OrElse Boolean.TryParse(value, Nothing)) Then literal = "(""" & text.ToString & """)"
-        Dim filled As New System.Text.StringBuilder
-        Dim inText As Boolean = False
-        Dim i As Integer = 0
-        Do While i < mathFormula.Length
-            If String.CompareOrdinal(mathFormula, i, placeholder, 0, placeholder.Length) = 0 Then
-                filled.Append(If(inText, text.ToString, literal))
-                i += placeholder.Length
-            Else
-                If mathFormula(i) = """"c OrElse mathFormula(i) = ChrW(&H201C) OrElse mathFormula(i) = ChrW(&H201D) OrElse mathFormula(i) = ChrW(&HFF02) Then inText = Not inText
-                filled.Append(mathFormula(i))
-                i += 1
-            End If
-        Loop
-        Return filled.ToString
+        Return text.ToString
     End Function
 
     Private Function GetMathResults(ByVal cRow As DataRow, ByVal txtexpression As String) As Object
