@@ -15,6 +15,10 @@ Public Class HistoryNoteListTests
     <InlineData("History")>
     <InlineData("Note")>
     Public Sub ListsDateRangeAndPrivateRecords(ByVal Kind As String)
+        ' the list's Today is the day it refreshes on: a run that would cross midnight waits for it
+        Do While Date.Now.AddMinutes(1).Date > Date.Today
+            Threading.Thread.Sleep(1000)
+        Loop
         Dim Data As String = Host.SampleCopy()
         Dim File As XElement = XElement.Load(Data)
         For Each R In {Tuple.Create("Today's", Date.Today.AddHours(9), "false", "0001"), Tuple.Create("Older", New Date(2024, 2, 1, 10, 0, 0), "false", "0001"),
