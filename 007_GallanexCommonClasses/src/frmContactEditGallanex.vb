@@ -2068,7 +2068,6 @@ Public Class frmContactEditGallanex
 
         Return True
     End Function
-
     Private Function GetMathResults(ByVal cRow As System.Data.DataRow, ByVal txtexpression As String) As Object
         Try
             Dim objResult As Object = Nothing
