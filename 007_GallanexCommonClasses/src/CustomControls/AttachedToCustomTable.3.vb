@@ -395,7 +395,7 @@ Namespace CustomControls
                             ShowErrorMessage = False
                         End If
                     End Try
-                    ds.Tables(0).Rows.Add(oDataRow)
+                    If GridEX_CustomTables.InvokeRequired Then GridEX_CustomTables.Invoke(New MethodInvoker(Sub() ds.Tables(0).Rows.Add(oDataRow))) Else ds.Tables(0).Rows.Add(oDataRow)
                     itemscomplete += 1
                     If bgWorker IsNot Nothing Then
                         ' Cancellation is checked after a row is added, so a cancelled run still

@@ -137,7 +137,7 @@ Namespace CustomControls
                         End If
                     End Try
 
-                    ds.Tables(0).Rows.Add(row)
+                    If Me.GridEX_CustomTables.InvokeRequired Then Me.GridEX_CustomTables.Invoke(New MethodInvoker(Sub() ds.Tables(0).Rows.Add(row))) Else ds.Tables(0).Rows.Add(row)
                     cntCounter = cntCounter + 1
                     ' Cancellation is checked after the current row is added. On cancel the rows
                     ' so far stay in the table, and the grid is still bound.
