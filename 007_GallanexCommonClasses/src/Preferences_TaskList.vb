@@ -173,8 +173,8 @@ Public Class Preferences_TaskList
     End Property
     Public ReadOnly Property xmlFileNameColorRules() As String
         Get
-            ' With SharedPreferences on, PreferenceFolderShared must already have been set,
-            ' because its getter is read here. The same holds for the two properties below.
+            ' With SharedPreferences on, the shared folder is read here, or the own folder when
+            ' none was given. The same holds for the two properties below.
             If SharedPreferences Then
                 Return PreferenceFolderShared & "\ColorRules.xml"
             Else

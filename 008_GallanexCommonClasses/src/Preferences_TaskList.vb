@@ -458,8 +458,8 @@ Public Class Preferences_TaskList
             Me.CurrentDatabaseName = CurrentDatabaseName
 
             If sPreferenceFolderShared <> String.Empty Then
-                ' The shared folder is only assigned when a shared root is given. The
-                ' PreferenceFolderShared getter and the paths that use it need this value.
+                ' The shared folder is only assigned when a shared root is given; without one,
+                ' the PreferenceFolderShared getter and the paths that use it take the own folder.
                 ' Example: root "S:" and unique name "U1" give "S:\Gallanex\TaskList\U1", read
                 ' back as "S:\Gallanex\TaskList\U1\".
                 Me.PreferenceFolderShared = sPreferenceFolderShared & "\Gallanex\TaskList\" & UniqueFolderName

@@ -5,7 +5,8 @@ Imports Gallanex.Common.Classes
 
 ''' <summary>
 ''' The stored preferences (Preferences_Impact, Preferences_Memory and
-''' Preferences_Calendar, the built 006 copies), each over a fresh preference folder.
+''' Preferences_Calendar, the built 006 copies, and 007's Preferences_TaskList), each over a fresh
+''' preference folder.
 ''' </summary>
 <Collection("preference folders")>
 Public Class PreferencesTests
@@ -66,6 +67,15 @@ Public Class PreferencesTests
 
         Dim Calendar As New Preferences_Calendar(Prefs, String.Empty, "Sample")
         Assert.Equal("TRUE", Calendar.GetValue("MasterSwitch"))
+    End Sub
+
+    ''' <summary>A task list made without a shared root, with shared preferences on as by default, reads its layouts from its own folder.</summary>
+    <Fact>
+    Public Sub ATaskListWithoutASharedRootReadsItsLayoutsFromItsOwnFolder()
+        Dim TaskList As New Preferences_TaskList(Path.Combine(Folder, "prefs"), String.Empty, "Sample", String.Empty)
+
+        Assert.True(TaskList.SharedPreferences)
+        Assert.Equal(TaskList.PreferenceFolder, TaskList.AppLayoutFolder)
     End Sub
 
 End Class
