@@ -302,10 +302,7 @@ Partial Public Class frmDialogPrintEntity
                         End If
 
                     Else
-                        For Each Item As Contact In CurrentOpportunity.GetContacts(Nothing)
-                            ListBoxContacts.Items.Add(Item, True)
-                        Next
-
+                        ListBoxContacts.Items.Add(CurrentOpportunity, True)
                     End If
 
                     chkAttachContacts.Checked = False

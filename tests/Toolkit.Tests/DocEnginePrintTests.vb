@@ -49,4 +49,25 @@ Public Class DocEnginePrintTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The print dialog opened on an opportunity alone (as the opportunity list opens it: no activity, no record)
+    ''' lists the opportunity under Opportunities, whose box it attaches to (it listed the opportunity's contacts).
+    ''' </summary>
+    <Fact>
+    Public Sub PrintDialogOnAnOpportunityListsTheOpportunity()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
+        Try
+            Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "pe-" & Guid.NewGuid().ToString("N")) & "\"
+            Dim Workgroup As String = App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString()
+            Dim Opportunity As Object = App.ActFramework.Opportunities.GetOpportunities(Nothing)(0)
+            Using Dialog As New frmDialogPrintEntity(App, App.ActFramework, Nothing, Nothing, Gallanex.Common.Classes.ACTData.ACTTableName.Opportunity, "", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Opportunity, Nothing, Nothing, Nothing,
+                                                     New Gallanex.Common.Classes.Preferences_Impact(Folder, Workgroup), New Gallanex.Common.Classes.Preferences_View(Folder, Workgroup, "Sample", "OPPORTUNITY", False, ""), 0, 1, 1)
+                Dim List As CheckedListBox = CType(Dialog.Controls.Find("ListBoxContacts", True).Single(), CheckedListBox)
+                Assert.Equal(New Object() {Opportunity}, List.Items.Cast(Of Object)().ToArray())
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
