@@ -714,61 +714,73 @@ Public Class DataSchema
                 Case AutoDemo1
                     'already has the contact details
                     Dim schema_row As DataRow = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Project Name"
-                    schema_row.Item("ACTFieldType") = "Character"
-                    schema_row.Item("PropertyType") = "System.String"
-                    schema_row.Item("Length") = "120"
-                    ds_schema.Tables("Schema").Rows.Add(schema_row)
-
-                    schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Status"
+                    schema_row.Item("Alias") = "VIN"
                     schema_row.Item("ACTFieldType") = "Character"
                     schema_row.Item("PropertyType") = "System.String"
                     schema_row.Item("Length") = "60"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
                     schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Project Type"
+                    schema_row.Item("Alias") = "Make"
                     schema_row.Item("ACTFieldType") = "Character"
                     schema_row.Item("PropertyType") = "System.String"
                     schema_row.Item("Length") = "60"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
                     schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Location"
+                    schema_row.Item("Alias") = "Model"
                     schema_row.Item("ACTFieldType") = "Character"
                     schema_row.Item("PropertyType") = "System.String"
-                    schema_row.Item("Length") = "120"
-                    ds_schema.Tables("Schema").Rows.Add(schema_row)
-
-                    schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Project Lead"
-                    schema_row.Item("ACTFieldType") = "Character"
-                    schema_row.Item("PropertyType") = "System.String"
-                    schema_row.Item("Length") = "120"
-                    ds_schema.Tables("Schema").Rows.Add(schema_row)
-
-                    schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Confirmed"
-                    schema_row.Item("ACTFieldType") = "YesNo"
-                    schema_row.Item("PropertyType") = "System.Boolean"
                     schema_row.Item("Length") = "60"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
                     schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "End DateTime"
-                    schema_row.Item("ACTFieldType") = "DateTime"
-                    schema_row.Item("PropertyType") = "System.DateTime"
-                    ' Date-time fields use "8" and memo fields use "memo", the same markers that
-                    ' PopulateAttributes writes.
-                    schema_row.Item("Length") = "8"
+                    schema_row.Item("Alias") = "Manufacturer"
+                    schema_row.Item("ACTFieldType") = "Character"
+                    schema_row.Item("PropertyType") = "System.String"
+                    schema_row.Item("Length") = "60"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
                     schema_row = ds_schema.Tables("Schema").NewRow
-                    schema_row.Item("Alias") = "Start DateTime"
-                    schema_row.Item("ACTFieldType") = "DateTime"
-                    schema_row.Item("PropertyType") = "System.DateTime"
-                    schema_row.Item("Length") = "8"
+                    schema_row.Item("Alias") = "Body Color"
+                    schema_row.Item("ACTFieldType") = "Character"
+                    schema_row.Item("PropertyType") = "System.String"
+                    schema_row.Item("Length") = "60"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "Interior Color"
+                    schema_row.Item("ACTFieldType") = "Character"
+                    schema_row.Item("PropertyType") = "System.String"
+                    schema_row.Item("Length") = "60"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "SalesPerson"
+                    schema_row.Item("ACTFieldType") = "Character"
+                    schema_row.Item("PropertyType") = "System.String"
+                    schema_row.Item("Length") = "60"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "Odometer"
+                    schema_row.Item("ACTFieldType") = "Number"
+                    schema_row.Item("PropertyType") = "System.Decimal"
+                    schema_row.Item("Length") = "number"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "Year"
+                    schema_row.Item("ACTFieldType") = "Character"
+                    schema_row.Item("PropertyType") = "System.String"
+                    schema_row.Item("Length") = "60"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "Price"
+                    schema_row.Item("ACTFieldType") = "Currency"
+                    schema_row.Item("PropertyType") = "System.Decimal"
+                    schema_row.Item("Length") = "10, 2"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
                     schema_row = ds_schema.Tables("Schema").NewRow
@@ -790,6 +802,12 @@ Public Class DataSchema
                     schema_row.Item("ACTFieldType") = "Memo"
                     schema_row.Item("PropertyType") = "System.String"
                     schema_row.Item("Length") = "memo"
+                    ds_schema.Tables("Schema").Rows.Add(schema_row)
+
+                    schema_row = ds_schema.Tables("Schema").NewRow
+                    schema_row.Item("Alias") = "Picture"
+                    schema_row.Item("ACTFieldType") = "Picture"
+                    schema_row.Item("PropertyType") = "System.Drawing.Image"
                     ds_schema.Tables("Schema").Rows.Add(schema_row)
 
             End Select

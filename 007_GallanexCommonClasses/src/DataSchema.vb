@@ -775,59 +775,73 @@ Public Class DataSchema
 
                 Case AutoDemo1
                     myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Project Name"
-                    myRow("ACTFieldType") = "Character"
-                    myRow("PropertyType") = "System.String"
-                    myRow("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
-
-                    myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Status"
+                    myRow("Alias") = "VIN"
                     myRow("ACTFieldType") = "Character"
                     myRow("PropertyType") = "System.String"
                     myRow("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
 
                     myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Project Type"
+                    myRow("Alias") = "Make"
                     myRow("ACTFieldType") = "Character"
                     myRow("PropertyType") = "System.String"
                     myRow("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
 
                     myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Location"
+                    myRow("Alias") = "Model"
                     myRow("ACTFieldType") = "Character"
                     myRow("PropertyType") = "System.String"
-                    myRow("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
-
-                    myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Project Lead"
-                    myRow("ACTFieldType") = "Character"
-                    myRow("PropertyType") = "System.String"
-                    myRow("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
-
-                    myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Confirmed"
-                    myRow("ACTFieldType") = "YesNo"
-                    myRow("PropertyType") = "System.Boolean"
                     myRow("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
 
                     myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "End DateTime"
-                    myRow("ACTFieldType") = "DateTime"
-                    myRow("PropertyType") = "System.DateTime"
-                    myRow("Length") = "8"
+                    myRow("Alias") = "Manufacturer"
+                    myRow("ACTFieldType") = "Character"
+                    myRow("PropertyType") = "System.String"
+                    myRow("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
 
                     myRow = schemaDataSet.Tables("Schema").NewRow()
-                    myRow("Alias") = "Start DateTime"
-                    myRow("ACTFieldType") = "DateTime"
-                    myRow("PropertyType") = "System.DateTime"
-                    myRow("Length") = "8"
+                    myRow("Alias") = "Body Color"
+                    myRow("ACTFieldType") = "Character"
+                    myRow("PropertyType") = "System.String"
+                    myRow("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "Interior Color"
+                    myRow("ACTFieldType") = "Character"
+                    myRow("PropertyType") = "System.String"
+                    myRow("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "SalesPerson"
+                    myRow("ACTFieldType") = "Character"
+                    myRow("PropertyType") = "System.String"
+                    myRow("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "Odometer"
+                    myRow("ACTFieldType") = "Number"
+                    myRow("PropertyType") = "System.Decimal"
+                    myRow("Length") = "number"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "Year"
+                    myRow("ACTFieldType") = "Character"
+                    myRow("PropertyType") = "System.String"
+                    myRow("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "Price"
+                    myRow("ACTFieldType") = "Currency"
+                    myRow("PropertyType") = "System.Decimal"
+                    myRow("Length") = "10, 2"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
 
                     myRow = schemaDataSet.Tables("Schema").NewRow()
@@ -849,6 +863,12 @@ Public Class DataSchema
                     myRow("ACTFieldType") = "Memo"
                     myRow("PropertyType") = "System.String"
                     myRow("Length") = "memo"
+                    schemaDataSet.Tables("Schema").Rows.Add(myRow)
+
+                    myRow = schemaDataSet.Tables("Schema").NewRow()
+                    myRow("Alias") = "Picture"
+                    myRow("ACTFieldType") = "Picture"
+                    myRow("PropertyType") = "System.Drawing.Image"
                     schemaDataSet.Tables("Schema").Rows.Add(myRow)
             End Select
 

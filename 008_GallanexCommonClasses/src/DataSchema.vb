@@ -866,61 +866,73 @@ Public Class DataSchema
 
                 Case AutoDemo1
                     row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Project Name"
-                    row("ACTFieldType") = "Character"
-                    row("PropertyType") = "System.String"
-                    row("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(row)
-
-                    row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Status"
+                    row("Alias") = "VIN"
                     row("ACTFieldType") = "Character"
                     row("PropertyType") = "System.String"
                     row("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
                     row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Project Type"
+                    row("Alias") = "Make"
                     row("ACTFieldType") = "Character"
                     row("PropertyType") = "System.String"
                     row("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
                     row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Location"
+                    row("Alias") = "Model"
                     row("ACTFieldType") = "Character"
                     row("PropertyType") = "System.String"
-                    row("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(row)
-
-                    row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Project Lead"
-                    row("ACTFieldType") = "Character"
-                    row("PropertyType") = "System.String"
-                    row("Length") = "120"
-                    schemaDataSet.Tables("Schema").Rows.Add(row)
-
-                    row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Confirmed"
-                    row("ACTFieldType") = "YesNo"
-                    row("PropertyType") = "System.Boolean"
                     row("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
                     row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "End DateTime"
-                    row("ACTFieldType") = "DateTime"
-                    row("PropertyType") = "System.DateTime"
-                    ' Date fields use Length "8" and memo fields "memo", the same convention
-                    ' PopulateAttributes writes.
-                    row("Length") = "8"
+                    row("Alias") = "Manufacturer"
+                    row("ACTFieldType") = "Character"
+                    row("PropertyType") = "System.String"
+                    row("Length") = "60"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
                     row = schemaDataSet.Tables("Schema").NewRow()
-                    row("Alias") = "Start DateTime"
-                    row("ACTFieldType") = "DateTime"
-                    row("PropertyType") = "System.DateTime"
-                    row("Length") = "8"
+                    row("Alias") = "Body Color"
+                    row("ACTFieldType") = "Character"
+                    row("PropertyType") = "System.String"
+                    row("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "Interior Color"
+                    row("ACTFieldType") = "Character"
+                    row("PropertyType") = "System.String"
+                    row("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "SalesPerson"
+                    row("ACTFieldType") = "Character"
+                    row("PropertyType") = "System.String"
+                    row("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "Odometer"
+                    row("ACTFieldType") = "Number"
+                    row("PropertyType") = "System.Decimal"
+                    row("Length") = "number"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "Year"
+                    row("ACTFieldType") = "Character"
+                    row("PropertyType") = "System.String"
+                    row("Length") = "60"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "Price"
+                    row("ACTFieldType") = "Currency"
+                    row("PropertyType") = "System.Decimal"
+                    row("Length") = "10, 2"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
                     row = schemaDataSet.Tables("Schema").NewRow()
@@ -942,6 +954,12 @@ Public Class DataSchema
                     row("ACTFieldType") = "Memo"
                     row("PropertyType") = "System.String"
                     row("Length") = "memo"
+                    schemaDataSet.Tables("Schema").Rows.Add(row)
+
+                    row = schemaDataSet.Tables("Schema").NewRow()
+                    row("Alias") = "Picture"
+                    row("ACTFieldType") = "Picture"
+                    row("PropertyType") = "System.Drawing.Image"
                     schemaDataSet.Tables("Schema").Rows.Add(row)
 
             End Select

@@ -60,4 +60,18 @@ Public Class MathGeoAndProductFormsTests
         Assert.True(DataSchema.RequiredFieldsExists(CustomSubEntity.GetEntityManager(Framework, "ORDERS")))
     End Sub
 
+    ''' <summary>The Automobiles demo makes its table from its schema and adds its three cars to My Record.</summary>
+    <Fact>
+    Public Sub TheAutomobilesDemoAddsItsCarsToMyRecord()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Logon(File, "Alex Reed", "")
+        Assert.True(DataSchema.PopulateDemoData(App.ActFramework, Nothing, DataSchema.AutoDemo1, New ModuleOptions.AvailViewsDataTable(), App, False))
+
+        Dim Manager = CustomSubEntity.GetEntityManager(App.ActFramework, "Automobiles")
+        Dim Cars = CustomSubEntity.GetEntityList(Manager, App.ActFramework.Contacts.GetMyRecord(), Nothing, Nothing)
+        Assert.Equal({"Chevy", "Ferrari", "Triumph"}, Cars.Cast(Of CustomSubEntityGallanex).Select(Function(Car) CStr(CustomSubEntity.GetFieldDescriptorByAlias("Make", Manager).GetValue(Car))).OrderBy(Function(Make) Make))
+    End Sub
+
 End Class
