@@ -67,7 +67,7 @@ Partial Public Class CustomSubEntity
                 ix += 1
             Next
             If Reflection.Assembly.GetEntryAssembly().GetName.Version > New Version(12, 0, 0, 0) Then
-                cOpportunityz = CallByName(HostFramework.Groups, "GetGroupsByID", CallType.Method, New Object() {oOpportunityIds})
+                CallByName(cCustomSubEntityGallanex, "SetOpportunities", CallType.Method, New Object() {HostFramework.Opportunities.GetOpportunitiesByID(Nothing, oOpportunityIds)})
             End If
             Return True
         Catch ex As Exception
