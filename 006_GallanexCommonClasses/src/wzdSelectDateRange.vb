@@ -83,9 +83,9 @@ Public Class wzdSelectDateRange
         Me.FieldStart = fieldName1
         Me.FieldEnd = fieldName2
         Me.FieldDuration = fieldDuration
-        ' Only TBL_CUSTOM gets a manager. For TBL_CUSTOMPARENT the custom branch finds none and
-        ' adds nothing, and New Field takes the non-custom path.
-        If Me.TableName = ACTData.ACTTableName.TBL_CUSTOM Then
+        ' A custom table, as a child or as the parent, gets its manager, which the custom branch
+        ' and New Field use.
+        If Me.TableName = ACTData.ACTTableName.TBL_CUSTOM Or Me.TableName = ACTData.ACTTableName.TBL_CUSTOMPARENT Then
             EntityManager = CustomSubEntity.GetEntityManager(Me.HostFramework, Me.CustomTableName)
         End If
         ' Called after every field is set, because PopulateFields reads them to pick the initial

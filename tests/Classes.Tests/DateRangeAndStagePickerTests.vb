@@ -78,4 +78,25 @@ Public Class DateRangeAndStagePickerTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The date range wizard opened for a custom table as the parent (TBL_CUSTOMPARENT) offers that table's date fields.
+    ''' </summary>
+    <Fact>
+    Public Sub DateRangeWizardOffersTheDateFieldsOfACustomParentTable()
+        Using App As Act.UI.ActApplication = LogOn()
+            Dim Framework As Act.Framework.ActFramework = App.ActFramework
+            Assert.NotNull(CustomSubEntity.NewSubEntity(Framework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+            For Each Name As String In {"Due", "Done"}
+                Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor(Name, Name, CustomSubEntity.GetCustomEntityDescriptor(Framework, "PROJECTS"), Act.Framework.Database.FieldDataType.Date))
+            Next
+            Framework.Database.UnlockDatabase()
+
+            Using Wizard As New wzdSelectDateRange(Framework, Nothing, ACTData.ACTTableName.TBL_CUSTOMPARENT, "PROJECTS", "Due", "Done", "")
+                Assert.Equal(2, CObj(Wizard.Controls.Find("cboStart", True)(0)).Items.Count)
+                Assert.Equal("Done", Wizard.GetFieldEnd)
+            End Using
+        End Using
+    End Sub
+
 End Class
