@@ -75,8 +75,8 @@ Public Class frmEntitySelect
             frmEntitySelect._CustomTableName = String.Empty
         Else
             Me.uiBtnOK.Enabled = True
-            ' The bound table must have a "Name" column.
-            frmEntitySelect._CustomTableName = CType(Me.GridEXViews.GetRow.DataRow, DataRowView).Item("Name").ToString
+            ' The list is the modules list, whose custom table rows hold the table's name.
+            frmEntitySelect._CustomTableName = CType(Me.GridEXViews.GetRow.DataRow, DataRowView).Item("ViewCustomTableName").ToString
         End If
     End Sub
 

@@ -60,6 +60,8 @@ Public Class frmEntitySelect
             _CustomTableName = String.Empty
         Else
             Me.uiBtnOK.Enabled = True
+            ' The list is the modules list, whose custom table rows hold the table's name.
+            _CustomTableName = CType(GridEXViews.GetRow.DataRow, DataRowView).Item("ViewCustomTableName").ToString
         End If
 
     End Sub

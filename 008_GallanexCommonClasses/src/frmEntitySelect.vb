@@ -63,7 +63,7 @@ Public Class frmEntitySelect
             _CustomTableName = String.Empty
         Else
             uiBtnOK.Enabled = True
-            _CustomTableName = CType(GridEXViews.GetRow.DataRow, DataRowView).Item("Name").ToString
+            _CustomTableName = CType(GridEXViews.GetRow.DataRow, DataRowView).Item("ViewCustomTableName").ToString
         End If
     End Sub
 

@@ -265,4 +265,31 @@ Public Class DialogsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The table picker frmEntitySelect: a custom table's row chosen and OK pressed closes it with OK, giving that table.
+    ''' </summary>
+    <Fact>
+    Sub EntitySelectDialogGivesTheTableChosen()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Assert.NotNull(CustomSubEntity.NewSubEntity(App.ActFramework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Dim Result As DialogResult
+            Using Dialog As New frmEntitySelect(App, App.ActFramework, NewPreferences(App))
+                WithHand(Sub() Result = Dialog.ShowDialog(App),
+                         Sub(F)
+                             If F IsNot Dialog OrElse F.Tag IsNot Nothing Then Exit Sub
+                             F.Tag = "picked"
+                             Dim Grid = CType(F.Controls.Find("GridEXViews", True)(0), DataGridView)
+                             Dim Row = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) CType(R.DataBoundItem, Data.DataRowView)("ViewCustomTableName").ToString = "PROJECTS")
+                             Grid.CurrentCell = Row.Cells.Cast(Of DataGridViewCell).First(Function(C) C.Visible)
+                             F.BeginInvoke(New Action(Sub() CType(F.Controls.Find("uiBtnOK", True)(0), Button).PerformClick()))
+                         End Sub, New List(Of String))
+            End Using
+            Assert.Equal(DialogResult.OK, Result)
+            Assert.Equal("PROJECTS", GetType(frmEntitySelect).GetMethod("GetSelectedViewName", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, Nothing))
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
