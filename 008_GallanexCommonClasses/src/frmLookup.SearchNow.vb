@@ -83,7 +83,7 @@ Partial Class frmLookup
             ElseIf TypeOf Me.cboTableFields.SelectedItem Is CustomEntityFieldDescriptor Then
                 Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(Me.HostFramework, CStr(Me.cboLookupTables.SelectedItem))
                 Dim Filters(0) As Act.Framework.IFilterCriteria
-                Filters(0) = CustomSubEntity.FilterCriteria(EntityManager, CType(Me.cboTableFields.SelectedItem, CustomEntityFieldDescriptor).DisplayName, Act.Framework.ComparisonFilterCriteria.Operation.Equals, Me.cboLookupText.Text)
+                Filters(0) = frmGoTo.LookupFilter(EntityManager, CType(Me.cboTableFields.SelectedItem, CustomEntityFieldDescriptor).DisplayName, CType(Me.cboLookupCriteria.SelectedItem, OperatorEnum), Me.cboLookupText.Text)
                 Dim Found As ContactList = CustomSubEntity.GetContacts(Me.HostFramework, EntityManager.GetCustomEntities(Nothing, Filters), False)
                 If Found IsNot Nothing Then
                     Select Case Found.Count

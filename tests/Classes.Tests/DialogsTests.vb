@@ -292,4 +292,45 @@ Public Class DialogsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The Go To dialog (frmGoTo) finds by the operator chosen: Contains "lph" on a project's Code finds the contact of
+    ''' project "Alpha" (not none, as an equality test would).
+    ''' </summary>
+    <Fact>
+    Sub GoToDialogFindsByTheOperatorChosen()
+        Dim App As Act.UI.ActApplication = LogOn()
+        Try
+            Dim Framework As Act.Framework.ActFramework = App.ActFramework
+            Assert.NotNull(CustomSubEntity.NewSubEntity(Framework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
+            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("Code", "Code", CustomSubEntity.GetCustomEntityDescriptor(Framework, "PROJECTS"), Act.Framework.Database.FieldDataType.Character))
+            Framework.Database.UnlockDatabase()
+            Dim Manager = CustomSubEntity.GetEntityManager(Framework, "PROJECTS")
+            Dim Sam As Act.Framework.Contacts.Contact = Framework.Contacts.GetContactsByID(Nothing, {New Guid("00000000-0000-0000-0002-000000000003")})(0)
+            For Each Code As String In {"Alpha", "Beta"}
+                Dim Item As CustomSubEntityGallanex = Manager.CreateCustomEntity()
+                CustomSubEntity.GetFieldDescriptorByAlias("Code", Manager).SetValue(Item, Code)
+                If Code = "Alpha" Then Item.SetContacts(Framework.Contacts.GetContactsByID(Nothing, {Sam.ID}))
+                Item.Update()
+            Next
+            Dim Messages As New List(Of String)
+            Using Dialog As New frmGoTo(App, Framework, NewPreferences(App), ACTData.ACTTableName.TBL_CUSTOM, Nothing, "PROJECTS", "")
+                WithHand(Sub() Dialog.ShowDialog(App),
+                         Sub(F)
+                             If F IsNot Dialog OrElse F.Tag IsNot Nothing Then Exit Sub
+                             F.Tag = "asked"
+                             Dim Fields = CType(F.Controls.Find("cboTableFields", True)(0), ComboBox)
+                             Fields.SelectedItem = Fields.Items.Cast(Of Object).First(Function(I) I.DisplayName = "Code")
+                             CType(F.Controls.Find("cboLookupCriteria", True)(0), ComboBox).SelectedItem = Act.Framework.Lookups.OperatorEnum.Contains
+                             F.Controls.Find("cboLookupText", True)(0).Text = "lph"
+                             F.BeginInvoke(New Action(Sub() CType(F.Controls.Find("btnOK", True)(0), Button).PerformClick()))
+                         End Sub, Messages)
+            End Using
+            Assert.Empty(Messages)
+            Assert.Equal(Sam.ID, App.ApplicationState.CurrentContact.ID)
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class

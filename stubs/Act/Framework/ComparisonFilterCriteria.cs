@@ -14,7 +14,7 @@ namespace Act.Framework
 
         internal bool PassesRecord(Record record) { return field == null || Passes(field.ValueOf(record)); }
 
-        public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual, None }
+        public enum Operation { EqualTo, Equals, Equal, NotEqual, NotEquals, GreaterThanOrEqual, GreaterThanOrEqualTo = GreaterThanOrEqual, None, GreaterThan, LessThan, LessThanOrEqual, Like }
 
         public Operation Comparison { get; private set; }
         public object Value { get; private set; }
@@ -25,6 +25,9 @@ namespace Act.Framework
         protected bool Passes(object fieldValue)
         {
             object want = Value;
+            // a text pattern, % standing for any run of characters
+            if (Comparison == Operation.Like)
+                return fieldValue != null && System.Text.RegularExpressions.Regex.IsMatch(fieldValue.ToString(), "^" + System.Text.RegularExpressions.Regex.Escape(Convert.ToString(want)).Replace("%", ".*") + "$", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
             if (fieldValue is bool && want != null && !(want is bool))
             {
                 // a yes/no field compared with 0/1 (or "0"/"1", "true"/"false")
@@ -41,11 +44,13 @@ namespace Act.Framework
             else if (fieldValue != null && want != null && !(want.GetType() == fieldValue.GetType()))
                 want = Convert.ChangeType(want, fieldValue.GetType());
             if (Comparison == Operation.NotEqual || Comparison == Operation.NotEquals) return !Equals(fieldValue, want);
-            if (Comparison == Operation.GreaterThanOrEqual)
+            if (Comparison == Operation.GreaterThanOrEqual || Comparison == Operation.GreaterThan || Comparison == Operation.LessThan || Comparison == Operation.LessThanOrEqual)
             {
                 if (fieldValue is bool) fieldValue = (bool)fieldValue ? 1 : 0;
                 if (want is bool) want = (bool)want ? 1 : 0;
-                return fieldValue != null && want != null && System.Collections.Comparer.DefaultInvariant.Compare(fieldValue, Convert.ChangeType(want, fieldValue.GetType())) >= 0;
+                if (fieldValue == null || want == null) return false;
+                int order = System.Collections.Comparer.DefaultInvariant.Compare(fieldValue, Convert.ChangeType(want, fieldValue.GetType()));
+                return Comparison == Operation.GreaterThan ? order > 0 : Comparison == Operation.LessThan ? order < 0 : Comparison == Operation.LessThanOrEqual ? order <= 0 : order >= 0;
             }
             return Equals(fieldValue, want);
         }
