@@ -319,9 +319,9 @@ Public Class frmGoTo
             customEntity = CustomSubEntity.GetEntityManager(Me.HostFramework, entitytype)
 
             Dim contactFilters(0) As Act.Framework.IFilterCriteria
-            ' The sub-table filter compares the chosen field with the typed text by the chosen
-            ' operator.
-            contactFilters(0) = LookupFilter(customEntity, CType(Me.cboTableFields.SelectedItem, MutableEntityFieldDescriptor).DisplayName, CType(cboLookupCriteria.SelectedItem, OperatorEnum), Me.cboLookupText.Text)
+            ' The sub-table filter compares the chosen field's display name and the typed text
+            ' with Equals.
+            contactFilters(0) = CustomSubEntity.FilterCriteria(customEntity, CType(Me.cboTableFields.SelectedItem, MutableEntityFieldDescriptor).DisplayName, ComparisonFilterCriteria.Operation.Equals, Me.cboLookupText.Text)
 
             Dim customEntities As CustomEntityList(Of CustomSubEntityGallanex) = Nothing
             customEntities = customEntity.GetCustomEntities(Nothing, contactFilters)
@@ -356,37 +356,6 @@ Public Class frmGoTo
         End Try
     End Sub
 
-
-    ''' <summary>
-    ''' The filter of a sub-table's records whose field (by display name) compares with the text by
-    ''' the lookup operator. An operator the filter has no form for (does not contain, the date
-    ''' periods and ranges) compares with Equals.
-    ''' </summary>
-    Friend Shared Function LookupFilter(ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal FieldName As String, ByVal LookupOperator As OperatorEnum, ByVal Text As String) As Act.Framework.IFilterCriteria
-        Select Case LookupOperator
-            Case OperatorEnum.Contains
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.Like, "%" & Text & "%")
-            Case OperatorEnum.BeginsWith
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.Like, Text & "%")
-            Case OperatorEnum.EndsWith
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.Like, "%" & Text)
-            Case OperatorEnum.NotEqualTo
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.NotEquals, Text)
-            Case OperatorEnum.GreaterThan
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.GreaterThan, Text)
-            Case OperatorEnum.GreaterThanOrEqualTo, OperatorEnum.OnOrAfter
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.GreaterThanOrEqual, Text)
-            Case OperatorEnum.LessThan
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.LessThan, Text)
-            Case OperatorEnum.LessThanOrEqualTo, OperatorEnum.OnOrBefore
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.LessThanOrEqual, Text)
-            Case OperatorEnum.IsNull
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.Equals, DBNull.Value)
-            Case OperatorEnum.NotNull
-                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.NotEquals, DBNull.Value)
-        End Select
-        Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, ComparisonFilterCriteria.Operation.Equals, Text)
-    End Function
 
     Private Sub cboTableFields_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try

@@ -83,7 +83,7 @@ Partial Class frmLookup
             ElseIf TypeOf Me.cboTableFields.SelectedItem Is CustomEntityFieldDescriptor Then
                 Dim EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex) = CustomSubEntity.GetEntityManager(Me.HostFramework, CStr(Me.cboLookupTables.SelectedItem))
                 Dim Filters(0) As Act.Framework.IFilterCriteria
-                Filters(0) = frmGoTo.LookupFilter(EntityManager, CType(Me.cboTableFields.SelectedItem, CustomEntityFieldDescriptor).DisplayName, CType(Me.cboLookupCriteria.SelectedItem, OperatorEnum), Me.cboLookupText.Text)
+                Filters(0) = LookupFilter(EntityManager, CType(Me.cboTableFields.SelectedItem, CustomEntityFieldDescriptor).DisplayName, CType(Me.cboLookupCriteria.SelectedItem, OperatorEnum), Me.cboLookupText.Text)
                 Dim Found As ContactList = CustomSubEntity.GetContacts(Me.HostFramework, EntityManager.GetCustomEntities(Nothing, Filters), False)
                 If Found IsNot Nothing Then
                     Select Case Found.Count
@@ -108,5 +108,36 @@ Partial Class frmLookup
             Gallanex.Common.Utilities.LogError.Write(ex, "frmLookup:SearchNow")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The filter of a sub-table's records whose field (by display name) compares with the text by
+    ''' the chosen operator. An operator the filter has no form for (full text, lists, periods)
+    ''' compares with Equals.
+    ''' </summary>
+    Private Shared Function LookupFilter(ByVal EntityManager As CustomSubEntityManager(Of CustomSubEntityGallanex), ByVal FieldName As String, ByVal LookupOperator As OperatorEnum, ByVal Text As String) As Act.Framework.IFilterCriteria
+        Select Case LookupOperator
+            Case OperatorEnum.CONTAINS
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.Like, "%" & Text & "%")
+            Case OperatorEnum.BEGINS
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.Like, Text & "%")
+            Case OperatorEnum.ENDS
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.Like, "%" & Text)
+            Case OperatorEnum.IS_NOT_EQUAL_TO
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.NotEquals, Text)
+            Case OperatorEnum.GREATER
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.GreaterThan, Text)
+            Case OperatorEnum.GREATER_EQUAL
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.GreaterThanOrEqual, Text)
+            Case OperatorEnum.LESS
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.LessThan, Text)
+            Case OperatorEnum.LESS_EQUAL
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.LessThanOrEqual, Text)
+            Case OperatorEnum.IS_EMPTY
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.Equals, DBNull.Value)
+            Case OperatorEnum.IS_NOTEMPTY
+                Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.NotEquals, DBNull.Value)
+        End Select
+        Return CustomSubEntity.FilterCriteria(EntityManager, FieldName, Act.Framework.ComparisonFilterCriteria.Operation.Equals, Text)
+    End Function
 
 End Class

@@ -293,19 +293,19 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' The Go To dialog (frmGoTo) finds by the operator chosen: Contains "lph" on a project's Code finds the contact of
-    ''' project "Alpha" (not none, as an equality test would).
+    ''' The lookup dialog (frmLookup) finds by the operator chosen: not equal to "Beta" on the Code of a custom table
+    ''' "Tasks" (the custom table the dialog lists) finds the contact of item "Alpha" (not none, as an equality test would).
     ''' </summary>
     <Fact>
-    Sub GoToDialogFindsByTheOperatorChosen()
+    Sub LookupDialogFindsByTheOperatorChosen()
         Dim App As Act.UI.ActApplication = LogOn()
         Try
             Dim Framework As Act.Framework.ActFramework = App.ActFramework
-            Assert.NotNull(CustomSubEntity.NewSubEntity(Framework, "PROJECTS", "Projects", Nothing, True, "Customer projects", Nothing))
+            Assert.NotNull(CustomSubEntity.NewSubEntity(Framework, "TASKS", "Tasks", Nothing, True, "Customer tasks", Nothing))
             Framework.Database.LockDatabase(Act.Framework.DatabaseLockReason.SchemaChange)
-            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("Code", "Code", CustomSubEntity.GetCustomEntityDescriptor(Framework, "PROJECTS"), Act.Framework.Database.FieldDataType.Character))
+            Framework.Fields.Save(New Act.Framework.Database.FieldDescriptor("Code", "Code", CustomSubEntity.GetCustomEntityDescriptor(Framework, "TASKS"), Act.Framework.Database.FieldDataType.Character))
             Framework.Database.UnlockDatabase()
-            Dim Manager = CustomSubEntity.GetEntityManager(Framework, "PROJECTS")
+            Dim Manager = CustomSubEntity.GetEntityManager(Framework, "TASKS")
             Dim Sam As Act.Framework.Contacts.Contact = Framework.Contacts.GetContactsByID(Nothing, {New Guid("00000000-0000-0000-0002-000000000003")})(0)
             For Each Code As String In {"Alpha", "Beta"}
                 Dim Item As CustomSubEntityGallanex = Manager.CreateCustomEntity()
@@ -314,15 +314,16 @@ Public Class DialogsTests
                 Item.Update()
             Next
             Dim Messages As New List(Of String)
-            Using Dialog As New frmGoTo(App, Framework, NewPreferences(App), ACTData.ACTTableName.TBL_CUSTOM, Nothing, "PROJECTS", "")
+            Using Dialog As New frmLookup(App, Framework, NewPreferences(App), ACTData.ACTTableName.TBL_CUSTOM, Nothing, "TASKS", "")
                 WithHand(Sub() Dialog.ShowDialog(App),
                          Sub(F)
                              If F IsNot Dialog OrElse F.Tag IsNot Nothing Then Exit Sub
                              F.Tag = "asked"
+                             CType(F.Controls.Find("cboLookupTables", True)(0), ComboBox).SelectedItem = "Tasks"
                              Dim Fields = CType(F.Controls.Find("cboTableFields", True)(0), ComboBox)
                              Fields.SelectedItem = Fields.Items.Cast(Of Object).First(Function(I) I.DisplayName = "Code")
-                             CType(F.Controls.Find("cboLookupCriteria", True)(0), ComboBox).SelectedItem = Act.Framework.Lookups.OperatorEnum.Contains
-                             F.Controls.Find("cboLookupText", True)(0).Text = "lph"
+                             CType(F.Controls.Find("cboLookupCriteria", True)(0), ComboBox).SelectedItem = Act.Framework.Lookups.OperatorEnum.IS_NOT_EQUAL_TO
+                             F.Controls.Find("cboLookupText", True)(0).Text = "Beta"
                              F.BeginInvoke(New Action(Sub() CType(F.Controls.Find("btnOK", True)(0), Button).PerformClick()))
                          End Sub, Messages)
             End Using
