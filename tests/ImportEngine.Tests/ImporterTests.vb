@@ -63,4 +63,14 @@ Public Class ImporterTests
         Assert.Single(Saved.Tables("Group").Select("Name = 'Suppliers'"))
     End Sub
 
+    ''' <summary>
+    ''' A line with fewer fields than the header: the columns after its last field stay empty (each took the last field's
+    ''' value).
+    ''' </summary>
+    <Fact>
+    Public Sub ShortLineLeavesLaterColumnsEmpty()
+        Dim Saved As DataSet = Import("Contact", 1, "CONTACTID,Contact,Phone" & vbCrLf & Guid.NewGuid().ToString() & ",Jo Banks" & vbCrLf)
+        Assert.Equal("", Saved.Tables("Contact").Select("FullName = 'Jo Banks'").Single()("BUSINESS_PHONE").ToString())
+    End Sub
+
 End Class
