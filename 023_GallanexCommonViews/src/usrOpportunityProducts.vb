@@ -603,7 +603,7 @@ Public Class usrOpportunityProducts
             If mGrid.GetValue("Quantity") Is Nothing Then mGrid.SetValue("Quantity", 1)
             If Not myProduct Is Nothing Then
                 If mGrid.GetValue("Name") IsNot myProduct.Name Then
-                    mGrid.SetValue("OPPORTUNITYPRODUCT ID", myProduct.ID)
+                    mGrid.SetValue("ProductID", myProduct.ID)
                     mGrid.SetValue("ItemNumber", myProduct.ItemNumber)
                     mGrid.SetValue("Name", myProduct.Name)
                     mGrid.SetValue("Price", myProduct.Price)

@@ -601,7 +601,7 @@ Public Class usrOpportunityProducts
 
             If xReturnProduct IsNot Nothing Then
                 If mGrid.GetValue("Name") IsNot xReturnProduct.Name Then
-                    mGrid.SetValue("OPPORTUNITYPRODUCT ID", xReturnProduct.ID)
+                    mGrid.SetValue("ProductID", xReturnProduct.ID)
                     mGrid.SetValue("ItemNumber", xReturnProduct.ItemNumber)
                     mGrid.SetValue("Name", xReturnProduct.Name)
 
