@@ -164,14 +164,8 @@ Partial Public Class usrViewGeneric
                     'May need to handle calls or meeting types here
                     Return Nothing
                 ElseIf TypeOf (cRow.DataRow) Is Integer Then
-                    ' This is an ACT 6 record
-                    Dim cHistory As Object
-                    Dim cMessage As String = "HERE"
-                    For Each cHistory In CurrentHistoryList
-                        If cHistory.id = DirectCast(cRow.DataRow, System.Data.DataRowView).Row.ItemArray(0) Then
-                            Return cHistory
-                        End If
-                    Next
+                    ' This is an ACT 6 record: a 1-based position in CurrentHistoryList, as in GetContact.
+                    Return CurrentHistoryList.Item(CInt(cRow.DataRow) - 1)
                 Else
                     If HostFramework.IsLoggedOn = True Then
 
@@ -283,14 +277,8 @@ Partial Public Class usrViewGeneric
                     'May need to handle calls or meeting types here
                     Return Nothing
                 ElseIf TypeOf (cRow.DataRow) Is Integer Then
-                    ' This is an ACT 6 record
-                    Dim cHistory As Object
-                    Dim cMessage As String = "HERE"
-                    For Each cHistory In CurrentHistoryList
-                        If cHistory.id = DirectCast(cRow.DataRow, System.Data.DataRowView).Row.ItemArray(0) Then
-                            Return cHistory
-                        End If
-                    Next
+                    ' This is an ACT 6 record: a 1-based position in CurrentHistoryList, as in GetContact.
+                    Return CurrentHistoryList.Item(CInt(cRow.DataRow) - 1)
                 Else
                     If HostFramework.IsLoggedOn = True Then
 
