@@ -472,18 +472,28 @@ Partial Public Class usrViewGeneric
                             lookupCriteria = HostFramework.Lookups.LoadLookupCriteria(fs)
                             fs.Close()
                         End Using
-                        ' Every criteria file is run as a contact lookup, whichever table this
-                        ' view shows.
-                        Dim lookup As ContactLookup = HostFramework.Lookups.LookupContactsReplace(lookupCriteria, True, True)
-                        Dim cSavedContactList As ContactList = lookup.GetContacts(Nothing)
+                        ' Each criteria file is run as a lookup of the table this view shows.
+                        Dim cSavedCount As Integer
+                        Select Case HostTableName
+                            Case ACTTableName.Companies
+                                cSavedCount = HostFramework.Lookups.LookupCompaniesReplace(lookupCriteria).GetCompanies(Nothing).Count
+                            Case ACTTableName.Groups
+                                cSavedCount = HostFramework.Lookups.LookupGroupsReplace(lookupCriteria).GetGroups(Nothing).Count
+                            Case ACTTableName.Opportunities
+                                cSavedCount = HostFramework.Lookups.LookupOpportunitiesReplace(lookupCriteria).GetOpportunities(Nothing).Count
+                            Case Else
+                                Dim lookup As ContactLookup = HostFramework.Lookups.LookupContactsReplace(lookupCriteria, True, True)
+                                Dim cSavedContactList As ContactList = lookup.GetContacts(Nothing)
+                                cSavedCount = cSavedContactList.Count
+                        End Select
                         ' The count is written both to the grid cell and to the matching rule
                         ' rows, so the display and the saved file agree.
-                        lvwitem.Cells("FilterCount").Text = cSavedContactList.Count.ToString("N0")
+                        lvwitem.Cells("FilterCount").Text = cSavedCount.ToString("N0")
 
 
                         For Each myRulesRow As RulesRow In dsQueries.Tables("Rules").Rows
                             If myRulesRow("key") = lvwitem.Cells("Key").Text Then
-                                myRulesRow("FilterCount") = cSavedContactList.Count.ToString("N0")
+                                myRulesRow("FilterCount") = cSavedCount.ToString("N0")
                             End If
                         Next
 
