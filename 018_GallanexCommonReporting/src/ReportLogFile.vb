@@ -45,8 +45,8 @@ Public Class ReportLogFile
                     IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & GallanexEnumorators.GallanexSupportFolder)
                 End If
             End If
-            ' This must be set before the first Write. When it is False, every Write replaces the
-            ' whole file with its single line.
+            ' blnAppend decides only whether the trial write above starts the file afresh; every
+            ' Write adds its line to the file.
             lAppend = blnAppend
             ' The delete runs after the trial write, so the following Write starts a fresh file.
             If CreateNewLogFile Then
@@ -71,8 +71,8 @@ Public Class ReportLogFile
     Public Sub Write(CommandString As String)
         Try
             Dim lrdr As System.IO.StreamWriter
-            ' The file is opened per call. lAppend decides between appending and overwriting.
-            lrdr = New System.IO.StreamWriter(FileName, lAppend)
+            ' The file is opened per call and the line added to its end.
+            lrdr = New System.IO.StreamWriter(FileName, True)
             If Not lrdr Is Nothing Then
                 Dim ls As String
                 ls = Now.ToString & ": " & CommandString

@@ -33,4 +33,16 @@ Public Class ReportRunTests
                      ReportDataTests.PreviewOf("SELECT CONTACT.BUSINESS_CITY, COUNT(*) AS PEOPLE FROM CONTACT WHERE CONTACT.BUSINESS_CITY <> '' GROUP BY CONTACT.BUSINESS_CITY ORDER BY CONTACT.BUSINESS_CITY"))
     End Sub
 
+    ''' <summary>A run's log made to start afresh (append False) keeps every line written to it.</summary>
+    <Fact>
+    Public Sub ALogStartedAfreshKeepsEachLine()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "rl-" & Guid.NewGuid().ToString("N") & ".repx")
+        Dim Log As New ReportLogFile(File, False, False)
+        Log.Write("Report run")
+        Log.Write("Report e-mailed")
+        Dim Lines As String() = IO.File.ReadAllLines(Path.ChangeExtension(File, ".logfile"))
+        Assert.Equal({"Log File CReated", "Log file created", "Report run", "Report e-mailed"}, Lines.Select(Function(L) L.Substring(L.IndexOf(": ") + 2)).ToArray())
+        IO.File.Delete(Path.ChangeExtension(File, ".logfile"))
+    End Sub
+
 End Class
