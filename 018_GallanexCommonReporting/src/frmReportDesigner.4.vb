@@ -273,7 +273,7 @@ Partial Public Class frmReportDesigner
         PopulateDashboard()
     End Sub
 
-    Private Sub bar_SaveReport_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbSaveDesign.ItemClick
+    Private Sub bar_SaveReport_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
         UpdateReport()
         SaveReport()
     End Sub
@@ -426,7 +426,7 @@ Partial Public Class frmReportDesigner
     End Sub
 
 
-    Public Sub SaveReport() Handles bbSaveDesign.ItemClick, bbSaveFields.ItemClick, bbSaveReminders.ItemClick, bbSavePreview.ItemClick
+    Public Sub SaveReport()
         Try
 
             Dim tempDir As String = IO.Path.GetFullPath(IO.Path.GetTempPath())
