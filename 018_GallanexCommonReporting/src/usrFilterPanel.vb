@@ -146,7 +146,7 @@ Partial Public Class usrFilterPanel
         Me.CurrentConnectionString = CurrentConnectionString
         Me.QueryStatistics = QueryStatistics
         ' Add any initialization after the InitializeComponent() call.
-        TableInfo = TableInfo
+        TableInfo = New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", QueryString, Report.QueryTableName, Report.QueryFilterEditor)
         Try
             If TableInfo.TableNameParent = String.Empty Then
                 cboParentFilter.Items.Clear()

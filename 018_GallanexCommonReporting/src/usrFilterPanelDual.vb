@@ -94,7 +94,7 @@ Partial Public Class usrFilterPanelDual
         Me.Report = Report
         Me.CurrentConnectionString = CurrentConnectionString
         Me.QueryStatistics = QueryStatistics
-        Me.TableInfo = Me.TableInfo
+        Me.TableInfo = New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", QueryString, Report.QueryTableName, Report.QueryFilterEditor)
 
         Try
             Me.cboParentFilter.Items.Clear()

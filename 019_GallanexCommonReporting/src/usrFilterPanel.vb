@@ -123,7 +123,7 @@ Public Class usrFilterPanel
         Me.Report = Report
         Me.CurrentConnectionString = CurrentConnectionString
         Me.QueryStatistics = QueryStatistics
-        Me.TableInfo = TableInfo
+        Me.TableInfo = New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", QueryString, Report.QueryTableName, Report.QueryFilterEditor)
 
         Try
 

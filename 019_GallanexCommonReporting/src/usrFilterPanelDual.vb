@@ -112,9 +112,8 @@ Partial Public Class usrFilterPanelDual
         Me.CurrentConnectionString = CurrentConnectionString
         Me.QueryStatistics = QueryStatistics
 
-        ' TableInfo keeps its default of Nothing in this overload, and the QueryString argument is
-        ' not read. Paths that use TableInfo run against Nothing here.
-        Me.TableInfo = Me.TableInfo
+        ' The panel filters the query given, on the report's query table.
+        Me.TableInfo = New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", QueryString, Report.QueryTableName, Report.QueryFilterEditor)
         Try
             Me.cboParentFilter.Items.Clear()
             Me.cboParentFilter.Items.Add("All " & Report.QueryTableName)

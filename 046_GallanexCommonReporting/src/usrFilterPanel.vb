@@ -113,7 +113,7 @@ Public Class usrFilterPanel
         InitializeComponent()
         Me.Report = Report
         Me.CurrentConnectionString = CurrentConnectionString
-        Me.TableInfo = TableInfo
+        Me.TableInfo = New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", QueryString, Report.QueryTableName, Report.QueryFilterEditor)
         Try
             cboParentFilter.Items.Clear()
             cboParentFilter.Items.Add("All " & Report.QueryTableName)

@@ -82,4 +82,30 @@ Public Class ReportFormsTests
         Dim Rows As DataTable = Data.GetDataTable(Framework.CurrentACTOLEDB2, Query & " WHERE " & Info.FilterString, "CONTACT")
         Assert.Equal({"Lee Carter"}, Rows.Rows.Cast(Of DataRow).Select(Function(R) R("CONTACT").ToString()).ToArray())
     End Sub
+
+    ''' <summary>
+    ''' The criteria panels made on a report's query (usrFilterPanel's and usrFilterPanelDual's query constructors) filter
+    ''' that query's table: a city picked in either gives the filter that selects the contact of that city.
+    ''' </summary>
+    <Fact>
+    Public Sub CriteriaPanelsMadeOnAQueryFilterItsTable()
+        Dim Framework As Act.Framework.ActFramework = ReportDataTests.LogOn()
+        Dim Query As String = "SELECT CONTACT.CONTACT, CONTACT.BUSINESS_CITY FROM CONTACT"
+        Dim Report As New XtraReportACT With {.CurrentConnectionString = Framework.CurrentACTOLEDB2, .CurrentDatabase = Framework.CurrentDatabase, .QueryString = Query, .QueryTableName = "CONTACT"}
+        Dim Statistics As New ActiveDatabaseSoftware.ActiveQueryBuilder.QueryStatistics
+        For Each Name As String In {"CONTACT", "BUSINESS_CITY"}
+            Statistics.OutputColumns.Add(New ActiveDatabaseSoftware.ActiveQueryBuilder.OutputColumn With {.ColumnName = Name, .Expression = "CONTACT." & Name})
+        Next
+
+        Using Panel As New usrFilterPanel(Framework.CurrentACTOLEDB2, Report, Query, Statistics), Dual As New usrFilterPanelDual(Framework.CurrentACTOLEDB2, Report, Query, Statistics)
+            For Each P As Control In {Panel, Dual}
+                CType(P.GetType().GetProperty("FilterEditor1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(P), Janus.Windows.FilterEditor.FilterEditor).FilterCondition = New Condition("BUSINESS_CITY", Janus.Data.ConditionOperator.Equal, "Lakeside")
+            Next
+            For Each Filter As String In {Panel.getFilterString, Dual.getFilterString}
+                Dim Rows As DataTable = Data.GetDataTable(Framework.CurrentACTOLEDB2, Query & " WHERE " & Filter, "CONTACT")
+                Assert.Equal({"Pat Nguyen"}, Rows.Rows.Cast(Of DataRow).Select(Function(R) R("CONTACT").ToString()).ToArray())
+            Next
+        End Using
+    End Sub
+
 End Class
