@@ -108,4 +108,29 @@ Public Class ReportFormsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A report's criteria list with a subreport's panel added (AddSubReportFilterPanels), its criteria then cleared
+    ''' (UpdateFilters, as the report run window frmRun runs it): the report keeps its own query, not its subreport's.
+    ''' </summary>
+    <Fact>
+    Public Sub SubreportPanelsLeaveTheReportsQuery()
+        Dim Framework As Act.Framework.ActFramework = ReportDataTests.LogOn()
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "rs-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Dim SubReport As New XtraReportACT With {.QueryString = "SELECT COMPANY.NAME FROM COMPANY", .QueryTableName = "COMPANY"}
+        SubReport.SaveLayout(IO.Path.Combine(Folder, "Companies.repx"))
+        Dim Query As String = "SELECT CONTACT.CONTACT FROM CONTACT"
+        Dim Report As New XtraReportACT With {.CurrentConnectionString = Framework.CurrentACTOLEDB2, .CurrentDatabase = Framework.CurrentDatabase, .QueryString = Query, .QueryTableName = "CONTACT", .ReportPath = IO.Path.Combine(Folder, "Contacts.repx")}
+        Dim Detail As New DevExpress.XtraReports.UI.DetailBand
+        Detail.Controls.Add(New DevExpress.XtraReports.UI.XRSubreport With {.Name = "Companies", .ReportSourceUrl = IO.Path.Combine(Folder, "Companies.repx")})
+        Report.Bands.Add(Detail)
+
+        Using List As New CustomControls.usrListDataTables(Framework.CurrentACTOLEDB2, Nothing, Nothing, Report, New ActiveDatabaseSoftware.ActiveQueryBuilder.QueryStatistics)
+            List.SetDataSetString()
+            List.AddSubReportFilterPanels(Detail)
+            List.UpdateFilters()
+        End Using
+        Assert.Equal(Query, Report.QueryString)
+        IO.Directory.Delete(Folder, True)
+    End Sub
 End Class

@@ -254,11 +254,9 @@ Public Class usrListDataTables
                     Dim TmpReport As New Gallanex.ReportDesigner.XtraReportACT
                     TmpReport.LoadLayout(CType(ctrl, DevExpress.XtraReports.UI.XRSubreport).ReportSourceUrl)
                     TmpReport.ReportPath = CType(ctrl, DevExpress.XtraReports.UI.XRSubreport).ReportSourceUrl
+                    ' The subreport's query stays with its own panel: the report's base query and
+                    ' mode stay as SetDataSetString set them.
                     Dim TmpTableInfo As New TableInfoClass(CurrentConnectionString, "OleDb.OleDbDataAdapter", TmpReport.QueryString, TmpReport.QueryTableName, TmpReport.QueryLayout)
-                    isDataSetFromWizard = False
-                    ' Each subreport found overwrites QueryStringOriginal. After the walk it holds
-                    ' the query of the last subreport visited.
-                    QueryStringOriginal = TmpTableInfo.QueryString
                     TmpTableInfo.FilterEditor = TmpReport.QueryFilterEditor
                     Dim x1 As String = CType(ctrl, DevExpress.XtraReports.UI.XRControl).Name & "_usrFilterPanel"
                     Dim FP1 As usrFilterPanel = Me.Controls(x1)
