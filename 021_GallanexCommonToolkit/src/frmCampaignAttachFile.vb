@@ -8,6 +8,7 @@ Partial Public Class frmCampaignAttachFile
     Private HostFramework As ActFramework
     Private HostApplication As ActApplication
     Private ACTDatabasesTypes As ACTData.ACTTableName
+    Private SavedTemplate As String = String.Empty
 
     Private ReadOnly Property TemplateExtensions() As String
         Get
@@ -35,14 +36,15 @@ Partial Public Class frmCampaignAttachFile
 
     Public Property TemplatesEmailAttachment() As String
         Get
-            ' A selected item holding an ObjectNamed is required; the getter returns its
-            ' Value, the file name without extension.
+            ' The selected item's Value, the template's file name; with none selected (a saved
+            ' template no longer in the folder), the saved name the setter kept.
+            If cboTemplatesEmailAttachment.SelectedItem Is Nothing Then Return SavedTemplate
             Return CStr(CType(cboTemplatesEmailAttachment.SelectedItem.Value, Gallanex.Common.Utilities.Objects.ObjectNamed).Value)
         End Get
         Set(ByVal value As String)
-            ' Text must be set before the list is rebuilt, because PopulateListtemplates
-            ' reselects the item whose Value equals this Text.
-            cboTemplatesEmailAttachment.Text = value
+            ' The saved name must be kept before the list is rebuilt, because
+            ' PopulateListtemplates reselects the item whose Value equals it.
+            SavedTemplate = value
             PopulateListtemplates()
         End Set
     End Property
@@ -76,7 +78,7 @@ Partial Public Class frmCampaignAttachFile
 
         Try
             Me.cboTemplatesEmailAttachment.Items.Clear()
-            ' The placeholder has Value "(no template selected)", so setting that text
+            ' The placeholder has Value "(no template selected)", so that name, saved,
             ' reselects it.
             cboTemplatesEmailAttachment.Items.Add(New Gallanex.Common.Utilities.Objects.ObjectNamed("(no template selected)", "(no template selected)"))
 
@@ -113,9 +115,9 @@ Partial Public Class frmCampaignAttachFile
             'setting template name...
             Dim selectedItem As Janus.Windows.EditControls.UIComboBoxItem
             For Each selectedItem In cboTemplatesEmailAttachment.Items
-                ' Values are names without extension, so a saved "Letter" reselects
-                ' "Letter.TPL"; with no match nothing is selected.
-                If CType(selectedItem.Value, Gallanex.Common.Utilities.Objects.ObjectNamed).Value = cboTemplatesEmailAttachment.Text Then
+                ' Values are file names with extension, so a saved "Letter.TPL" reselects
+                ' the item shown as "Letter"; with no match nothing is selected.
+                If CType(selectedItem.Value, Gallanex.Common.Utilities.Objects.ObjectNamed).Value = SavedTemplate Then
                     cboTemplatesEmailAttachment.SelectedItem = selectedItem
                     Exit For
                 End If

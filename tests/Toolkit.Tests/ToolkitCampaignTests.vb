@@ -84,4 +84,26 @@ Public Class ToolkitCampaignTests
         App.Close()
     End Sub
 
+    ''' <summary>
+    ''' The attachment dialog as the campaign editor's Attachment opens it: the saved template is selected when it is in the
+    ''' template folder, and OK gives it back also when it is no longer there (as the editor's Save keeps it).
+    ''' </summary>
+    <Fact>
+    Public Sub AttachmentDialogKeepsTheSavedTemplate()
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
+        Dim Folder As String = Path.Combine(App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString, "Gallanex", "Toolkit", "Contact")
+        Directory.CreateDirectory(Folder)
+        File.WriteAllText(Path.Combine(Folder, "Letter.DOC"), "")
+        For Each Saved As String In {"Letter.DOC", "Old letter.DOC"}
+            Using Dialog As New frmCampaignAttachFile(App, App.ActFramework, ACTData.ACTTableName.ACTContact)
+                Dialog.TemplatesEmailAttachment = Saved
+                Dialog.Show()
+                Assert.Equal(Saved = "Letter.DOC", CampaignTests.Part(Dialog, "cboTemplatesEmailAttachment").SelectedItem IsNot Nothing)
+                CType(CampaignTests.Part(Dialog, "uibtnOK"), Button).PerformClick()
+                Assert.Equal(Saved, Dialog.TemplatesEmailAttachment)
+            End Using
+        Next
+        App.Close()
+    End Sub
+
 End Class
