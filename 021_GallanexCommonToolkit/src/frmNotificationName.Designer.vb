@@ -142,7 +142,7 @@ Partial Class frmNotificationName
         Me.txtActionName.BorderSize = 1
         Me.txtActionName.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.txtActionName.CornerDiameter = 4
-        Me.txtActionName.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Numeric
+        Me.txtActionName.DataType = Gallanex.Common.Classes.CustomControls.DataTypes.Character
         Me.txtActionName.DateValue = New Date(CType(0, Long))
         Me.txtActionName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtActionName.FontColor = System.Drawing.Color.Black
