@@ -227,7 +227,7 @@ Partial Public Class UsrViewOpportunityList
             Catch ex As Exception
 
             End Try
-            If Opportunities.Count > MaximumRecs Then
+            If Not Opportunities Is Nothing AndAlso Opportunities.Count > MaximumRecs Then
                 RefreshDecision = MessageBox.Show("Do you want to refresh " + (Opportunities.Count).ToString("n0") + " records? It may take a minute or two.", "Impact - Opportunity Plus", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             End If
 
@@ -469,8 +469,8 @@ Partial Public Class UsrViewOpportunityList
                 ' newly bound rows.
                 RestoreGroupsState(Me.usrGridExOpps.GridEX_Opps)
                 ' The host's current opportunity list is set to the loaded list so the host and
-                ' this view share the same records.
-                If Not Me.HostApplication Is Nothing Then Me.HostApplication.ApplicationState.SetCurrentOpportunityList(Opportunities, New Act.UI.UILookupManager.SimpleOpportunityQuery(Nothing, Nothing, Act.UI.UILookupManager.SimpleOpportunityQuery.OpportunityQueryType.Default))
+                ' this view share the same records; the opportunity tab mode loads none.
+                If Not Me.HostApplication Is Nothing AndAlso Not Opportunities Is Nothing Then Me.HostApplication.ApplicationState.SetCurrentOpportunityList(Opportunities, New Act.UI.UILookupManager.SimpleOpportunityQuery(Nothing, Nothing, Act.UI.UILookupManager.SimpleOpportunityQuery.OpportunityQueryType.Default))
             Else
                 usrGridExOpps.GridEXAddHandlers()
                 SetGridExDataBinding()

@@ -152,4 +152,31 @@ Public Class OpportunityListTests
         Assert.Equal({"Cordless drill", "Tool case"}, Listed.OrderBy(Function(N) N).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' Made as an opportunity's own tab (sub-view in the opportunity tab mode, which loads no list), its refresh runs to its
+    ''' end: the next refresh is not skipped, and the host's current opportunities stay as they were.
+    ''' </summary>
+    <Fact>
+    Public Sub OpportunityTabRefreshRunsToItsEnd()
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(OpportunityListTests).Assembly.Location), "sample.xml"), File)
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form
+                Dim List As New UsrViewOpportunityList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.SubView, GallanexEnumorators.EntityTabMode.Opportunity)
+                form.Controls.Add(List)
+                form.Show()
+                Dim Current As Act.Framework.Opportunities.OpportunityList = App.ActFramework.Opportunities.GetOpportunities(Nothing)
+                App.ApplicationState.SetCurrentOpportunityList(Current, Nothing)
+                List.RefreshOpportunityListPlus()
+                Assert.False(CBool(GetType(UsrViewOpportunityList).GetField("SkipRefresh", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(List)))
+                Assert.Same(Current, App.ApplicationState.CurrentOpportunities)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
