@@ -529,6 +529,11 @@ Partial Public Class UsrViewTaskList
                         Dim myActivity As Activity = row.GetRow.DataRow.Item("ACTActivity")
                         If Not myActivity Is Nothing Then
                             If cb.SelectedIndex = 0 Then
+                                ' Replace takes the activity's contacts off, then links the chosen ones.
+                                myActivity.ActivityContacts.Clear()
+                                For Each _contact As Contact In frmSelect.SelectedContacts
+                                    Classes.Activities.AddContactToActivity(myActivity, _contact)
+                                Next
                             Else
                                 For Each _contact As Contact In frmSelect.SelectedContacts
                                     Classes.Activities.AddContactToActivity(myActivity, _contact)

@@ -119,7 +119,12 @@ Partial Public Class UsrViewTaskList
                         If oActivity Is Nothing = False Then
 
                             If ocmbActivities.SelectedIndex = 0 Then
-
+                                ' Replace takes the activity's contacts off, then links the chosen
+                                ' ones.
+                                oActivity.ActivityContacts.Clear()
+                                For Each oContact In ocontactPicker.SelectedContacts
+                                    Gallanex.Common.Classes.Activities.AddContactToActivity(oActivity, oContact)
+                                Next
                             Else
                                 ' Append adds each chosen contact through the shared helper,
                                 ' leaving existing contact links on the activity in place.

@@ -490,6 +490,11 @@ Partial Public Class UsrViewTaskList
 
                         If Not currentActivity Is Nothing Then
                             If cb.SelectedIndex = 0 Then
+                                ' Replace takes the activity's contacts off, then links the chosen ones.
+                                currentActivity.ActivityContacts.Clear()
+                                For Each selectedContact As Act.Framework.Contacts.Contact In frmSelectContacts.SelectedContacts
+                                    Gallanex.Common.Classes.Activities.AddContactToActivity(currentActivity, selectedContact)
+                                Next
                             Else
                                 For Each selectedContact As Act.Framework.Contacts.Contact In frmSelectContacts.SelectedContacts
                                     Gallanex.Common.Classes.Activities.AddContactToActivity(currentActivity, selectedContact)

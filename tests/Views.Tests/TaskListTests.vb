@@ -56,4 +56,53 @@ Public Class TaskListTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Attach to › Contacts on a selected row, a contact ticked in the picker and OK with its preset Replace: the row's
+    ''' activity is with that contact alone (Replace changed nothing).
+    ''' </summary>
+    <Fact>
+    Public Sub AttachToContactsReplacesTheRowsContacts()
+        ' The sample data with ACT!'s last and first name fields, which the picker sorts the contacts by.
+        Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim Data As String = IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(TaskListTests).Assembly.Location), "sample.xml"))
+        Dim First As Integer = Data.IndexOf("<Field>")
+        IO.File.WriteAllText(File, Data.Insert(First, "<Field><Table>Contact</Table><Column>LASTNAME</Column><DisplayName>Last Name</DisplayName><DataType>Character</DataType></Field>" &
+                                                      "<Field><Table>Contact</Table><Column>FIRSTNAME</Column><DisplayName>First Name</DisplayName><DataType>Character</DataType></Field>"))
+        Dim App As New Act.UI.ActApplication
+        App.Show()
+        App.Logon(File, "Alex Reed", "")
+        Try
+            Using form As New Form, Picker As New Timer With {.Interval = 150}
+                Dim TaskList As New UsrViewTaskList(App, App.ActFramework, GallanexEnumorators.EntityViewMode.FullSearch, GallanexEnumorators.EntityTabMode.None, "\Views.Tests-" & Guid.NewGuid().ToString("N") & "\")
+                form.Controls.Add(TaskList)
+                form.Show()
+                TaskList.RefreshTaskListOnly()
+                Dim Ranges As Janus.Windows.GridEX.GridEX = Grid(TaskList, "GridEXDateRange")
+                Ranges.SelectedItems.Clear()
+                Ranges.SelectedItems.Add(Ranges.GetRows().ToList().FindIndex(Function(R) CStr(R.Cells("key").Value) = "All Dates"))
+                TaskList.RefreshTaskListOnly()
+                Grid(TaskList, "GridExActivities").SelectedItems.Add(0)
+
+                AddHandler Picker.Tick, Sub()
+                                            Dim Dialog As Act.UI.Contacts.ContactPickerDialog = Application.OpenForms.OfType(Of Act.UI.Contacts.ContactPickerDialog)().FirstOrDefault(Function(F) F.Visible)
+                                            If Dialog Is Nothing Then Return
+                                            Picker.Stop()
+                                            Dim List As CheckedListBox = DirectCast(Dialog.Controls.Find("contacts", True)(0), CheckedListBox)
+                                            List.SetItemChecked(List.Items.IndexOf("Pat Nguyen"), True)
+                                            Dialog.DialogResult = DialogResult.OK
+                                        End Sub
+                Picker.Start()
+                ' The command as the row's context menu raises it (the stand-in's context menu shows no sub-menus).
+                Dim Manager As Janus.Windows.UI.CommandBars.UICommandManager = GetType(UsrViewTaskList).GetProperty("UiCommandManager1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TaskList)
+                GetType(UsrViewTaskList).GetMethod("UiCommandManager1_CommandClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(TaskList, New Object() {Manager, New Janus.Windows.UI.CommandBars.CommandEventArgs(Manager.Commands("mnuAttachToContact"))})
+
+                Dim Row As DataRow = TaskList.oDSTasks.Tables("Tasks").Rows(0)
+                Assert.Equal("Follow up on quote", CStr(Row("ACTIVITY Regarding")))
+                Assert.Equal("Pat Nguyen", DirectCast(Row("ACTActivity"), Act.Framework.Activities.Activity).ScheduledWith)
+            End Using
+        Finally
+            App.Close()
+        End Try
+    End Sub
+
 End Class
