@@ -187,10 +187,25 @@ Public Class frmSelectContacts
 
 
                     Dim bDefault As Boolean = True
-                    ' The Contacts branch does not bind the available grid. It hosts a search view
-                    ' in Panel1 instead.
+                    ' A search view is hosted in Panel1.
                     Dim MyUrNote As New usrViewGeneric(Me.HostApplication, HostFramework, Nothing, GallanexEnumorators.EntityViewMode.View_Search, GallanexEnumorators.EntityTabMode.None, GallanexEnumorators.ComponentStyle.None, ACTData.ACTTableName.TBL_CONTACT, "Contact", Preferences, bDefault, String.Empty, String.Empty, String.Empty, Me.HostApplicationType, Me.ApplicationMode)
                     Me.Panel1.Controls.Add(MyUrNote)
+
+                    ' The selection is the tags of _Contacts, so the contacts are loaded into the
+                    ' available grid as the users are above; its buttons tag the grid's rows.
+                    Me._Contacts = Me.HostFramework.Contacts.GetContacts(Nothing)
+                    Try
+                        Me._Contacts.FieldDescriptors.Add(Me.HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.ISUSER", True))
+                        Me._Contacts.FieldDescriptors.Add(Me.HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.FULLNAME", True))
+                        Me._Contacts.FieldDescriptors.Add(Me.HostFramework.Contacts.GetMutableEntityFieldDescriptor("TBL_CONTACT.COMPANYNAME", True))
+                    Catch ex As Exception
+                    End Try
+                    Me.GridEX_Avaliable.DataSource = Me._Contacts
+                    If Not Me.SelectedContacts Is Nothing Then
+                        Me._Contacts.TaggedItems.Add(Me.SelectedContacts)
+                    End If
+                    Me.GridEX_Avaliable.RetrieveStructure()
+                    Me.GridEX_Avaliable.Refetch()
 
             End Select
 
