@@ -62,12 +62,8 @@ Public Class TaskListTests
     ''' </summary>
     <Fact>
     Public Sub AttachToContactsReplacesTheRowsContacts()
-        ' The sample data with ACT!'s last and first name fields, which the picker sorts the contacts by.
         Dim File As String = Path.Combine(Path.GetTempPath(), "act-" & Guid.NewGuid().ToString("N") & ".xml")
-        Dim Data As String = IO.File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(TaskListTests).Assembly.Location), "sample.xml"))
-        Dim First As Integer = Data.IndexOf("<Field>")
-        IO.File.WriteAllText(File, Data.Insert(First, "<Field><Table>Contact</Table><Column>LASTNAME</Column><DisplayName>Last Name</DisplayName><DataType>Character</DataType></Field>" &
-                                                      "<Field><Table>Contact</Table><Column>FIRSTNAME</Column><DisplayName>First Name</DisplayName><DataType>Character</DataType></Field>"))
+        IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TaskListTests).Assembly.Location), "sample.xml"), File)
         Dim App As New Act.UI.ActApplication
         App.Show()
         App.Logon(File, "Alex Reed", "")
