@@ -7,7 +7,6 @@ Public Class ReportLogFile
 
     Dim FileName As String
     Dim DLLName As String
-    Dim lAppend As Boolean
     Public Sub New(autoFileName As String, blnAppend As Boolean, CreateNewLogFile As Boolean)
         Try
             DLLName = DLLName
@@ -26,7 +25,8 @@ Public Class ReportLogFile
             Dim lrdr As System.IO.StreamWriter
             Try
                 ' This trial write shows whether the chosen location is writable. Its errors are
-                ' swallowed so that the File.Exists check alone decides the fallback.
+                ' swallowed so that the File.Exists check alone decides the fallback. blnAppend
+                ' decides only whether it starts the file afresh; every Write adds its line.
                 lrdr = New System.IO.StreamWriter(FileName, blnAppend)
                 If Not lrdr Is Nothing Then
                     lrdr.WriteLine(Now.ToString & ": Log File CReated")
@@ -45,9 +45,6 @@ Public Class ReportLogFile
                     IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & GallanexEnumorators.GallanexSupportFolder)
                 End If
             End If
-            ' blnAppend decides only whether the trial write above starts the file afresh; every
-            ' Write adds its line to the file.
-            lAppend = blnAppend
             ' The delete runs after the trial write, so the following Write starts a fresh file.
             If CreateNewLogFile Then
                 If IO.File.Exists(FileName) Then
