@@ -276,7 +276,7 @@ Partial Class usrAboutToolkit
 
 			If radAttachCompanyOnNewCurrent.Checked Then
 				Preferences.SetValue("AttachCompanyOnNew", "CURRENT")
-			ElseIf radStartupSelected.Checked Then
+			ElseIf radAttachCompanyOnNewAll.Checked Then
 				Preferences.SetValue("AttachCompanyOnNew", "ALL")
 			Else
 				Preferences.SetValue("AttachCompanyOnNew", "NONE")
