@@ -384,6 +384,7 @@ Partial Public Class usrViewGeneric
        ' A bitmap is passed only while the chart panel is open; otherwise PrintPreview receives
        ' Nothing.
        If Not uiPanelChart.Closed Then
+         ChartControl1.ExportToImage(imgPath, System.Drawing.Imaging.ImageFormat.Bmp)
          img = New Bitmap(imgPath)
        End If
 
