@@ -217,8 +217,7 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
             End If
 
             If LongitudeField IsNot Nothing And LatitudeField IsNot Nothing Then
-                ' The box size depends only on the slider value. CultureDistanceUnit changes the
-                ' label text but not the degrees searched.
+                ' The slider value is a distance in the unit set (CultureDistanceUnit).
                 Dim LimitMiles As Integer = uitbarNumberOfUnits.Value
 
                 ' This key stores the slider value, not the distance type. The distance type is
@@ -252,17 +251,14 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
                     End If
 
                     Dim milesPerDegree As Double = GetMilesPerDegree(fromLat)
-                    ' The per-degree factor cancels out, so the box reaches LimitMiles × 0.01
-                    ' degrees either side of the contact's latitude. A slider value of 25 gives
-                    ' ±0.25°, whatever unit is selected.
-                    Dim toLat As Double = fromLat + (milesPerDegree * LimitMiles) * 0.01 / milesPerDegree
-                    fromLat = fromLat - (milesPerDegree * LimitMiles) * 0.01 / milesPerDegree
+                    ' The slider distance, taken to miles, is turned into degrees: the miles of a
+                    ' degree of latitude, and of a degree of longitude at the contact's latitude.
+                    Dim RadiusMiles As Double = GetRadiusMiles(LimitMiles)
+                    Dim toLat As Double = fromLat + RadiusMiles / MilesPerDegLat
+                    fromLat = fromLat - RadiusMiles / MilesPerDegLat
 
-                    ' MilesPerDegLong cancels the same way, so the longitude span is also
-                    ' LimitMiles × 0.01 degrees each side. A value of 25 searches fromLong − 0.25
-                    ' to fromLong + 0.25.
-                    Dim toLong As Double = fromLong + (MilesPerDegLong * LimitMiles) * 0.01 / MilesPerDegLong
-                    fromLong = fromLong - (MilesPerDegLong * LimitMiles) * 0.01 / MilesPerDegLong
+                    Dim toLong As Double = fromLong + RadiusMiles / milesPerDegree
+                    fromLong = fromLong - RadiusMiles / milesPerDegree
 
                     StartGeoCodeWorker(fromLat, toLat, fromLong, toLong)
 
@@ -278,6 +274,20 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
         ' Math.Cos takes radians, so Latitude must be scaled by PiDiv180 before the call.
         Return MilesPerDegLat * Math.Cos(Latitude * PiDiv180)
 
+    End Function
+
+    ''' <summary>
+    ''' A slider distance in the set unit (CultureDistanceUnit), in miles.
+    ''' </summary>
+    Private Function GetRadiusMiles(ByVal Distance As Double) As Double
+        Select Case CultureDistanceUnit
+            Case DistanceUnit.Kilometers
+                Return Distance / 1.609344
+            Case DistanceUnit.NauticalMiles
+                Return Distance * 1.150779
+            Case Else
+                Return Distance
+        End Select
     End Function
     Private Sub PopulateGeoContactList(ByVal GeoContactList As ContactList)
 
@@ -430,11 +440,12 @@ Partial Public Class usrNavLookup : Inherits System.Windows.Forms.UserControl
 
 
                 Dim milesPerDegree As Double = GetMilesPerDegree(fromLat)
-                Dim toLat As Double = fromLat + (milesPerDegree * LimitMiles) * 0.01 / milesPerDegree
-                fromLat = fromLat - (milesPerDegree * LimitMiles) * 0.01 / milesPerDegree
+                Dim RadiusMiles As Double = GetRadiusMiles(LimitMiles)
+                Dim toLat As Double = fromLat + RadiusMiles / MilesPerDegLat
+                fromLat = fromLat - RadiusMiles / MilesPerDegLat
 
-                Dim toLong As Double = fromLong + (MilesPerDegLong * LimitMiles) * 0.01 / MilesPerDegLong
-                fromLong = fromLong - (MilesPerDegLong * LimitMiles) * 0.01 / MilesPerDegLong
+                Dim toLong As Double = fromLong + RadiusMiles / milesPerDegree
+                fromLong = fromLong - RadiusMiles / milesPerDegree
 
                 'build a bounding box around fromLat and fromLong with the dimensions of 2*limit (miles)
                 'convert that to minlong, maxlong, minlat,maxlat and find all contacts within that bounding box
