@@ -182,7 +182,6 @@ Public Class usrQueryBuilder
                         If System.Windows.Forms.MessageBox.Show("Add relationship " & relationstring & "?", "Relations", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                             abort = True
                         End If
-                        abort = True
                     Case "ParentEntityName"
                         abort = True
                     Case Else
