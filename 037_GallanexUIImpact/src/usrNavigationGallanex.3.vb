@@ -221,7 +221,7 @@ Partial Public Class usrNavigationGallanex
         HostApplication.UIContactManager.ShowListView()
     End Sub
 
-    Private Sub GridEX_FilesDataRules_dblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridEX_FilesDataRules.DoubleClick
+    Private Sub GridEX_FilesDataRules_dblClick(ByVal sender As Object, ByVal e As System.EventArgs)
         EditCriteria()
     End Sub
 

@@ -159,6 +159,36 @@ Public Class ImpactTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A double click on a saved lookup's row of the bar opens the host's advanced query with its criteria, once.
+    ''' </summary>
+    <Fact>
+    Public Sub NavigationBarDoubleClickOpensQueryOnce()
+        Using App As Act.UI.ActApplication = LoggedOn(Host.SampleCopy())
+            Dim Queries As String = Path.Combine(App.ActFramework.SupplementalFileManager.Workgroup.Path.ToString(), "Queries")
+            Directory.CreateDirectory(Queries)
+            File.WriteAllText(Path.Combine(Queries, "Hot Prospects.QRY"), "<lookup><criteria Column=""City"" Operator=""Contains"" Value=""a"" /></lookup>")
+            Dim Bar As New Gallanex.UI.Impact.usrNavigationGallanex(App, App.ActFramework)
+            CType(Member(Bar, "UiTPQueries"), Janus.Windows.UI.Tab.UITabPage).TabVisible = True
+            App.Controls.Add(Bar)
+            Bar.BringToFront()
+            Host.Pump(300)
+            Dim Grid As Janus.Windows.GridEX.GridEX = CType(Host.Find(Bar, "GridEX_FilesDataRules"), Janus.Windows.GridEX.GridEX)
+            Dim Index As Integer = Enumerable.Range(0, Grid.RowCount).Select(Function(I) CStr(Grid.GetRow(I).DataRow.Key)).ToList().IndexOf("Hot Prospects")
+            Assert.True(Index >= 0)
+            Grid.Row = Index
+            Dim Opened As Integer = 0
+            Dim Cancel As New Action(Of Form)(Sub(F)
+                                                  If F.Text = "Advanced Query" Then Opened += 1
+                                                  F.DialogResult = DialogResult.Cancel
+                                              End Sub)
+            Using Host.OnWindows("System.Windows.Forms.Form", Cancel, "System.Windows.Forms.Form", Cancel)
+                GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Grid, {EventArgs.Empty})
+            End Using
+            Assert.Equal(1, Opened)
+        End Using
+    End Sub
+
     ''' <summary>The phone menu's Send Text Message window: Send records the message as a history of the contact.</summary>
     <Fact>
     Public Sub TextMessageIsRecordedInContactHistory()
