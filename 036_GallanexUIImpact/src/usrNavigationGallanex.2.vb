@@ -154,7 +154,7 @@ Partial Public Class usrNavigationGallanex
 
     End Sub
 
-    Private Sub GridEX_FilesDataRules_dblClick(sender As Object, e As EventArgs) Handles GridEX_FilesDataRules.DoubleClick
+    Private Sub GridEX_FilesDataRules_dblClick(sender As Object, e As EventArgs)
         EditCriteria()
     End Sub
 
