@@ -487,9 +487,9 @@ Partial Public Class usrNavigationGallanex
                 LookupRemove()
             Case "mnuGrid_LookupsCreate"
                 LookupCreate()
-            Case " mnuGrid_LookupsSave"
+            Case "mnuGrid_LookupsSave"
                 LookupSave()
-            Case " mnuGrid_LookupsEdit"
+            Case "mnuGrid_LookupsEdit"
                 LookupEdit()
             Case " mnuGrid_LookupsRemoveAll"
                 'do nothing
