@@ -204,9 +204,10 @@ Partial Public NotInheritable Class frmAbout
                 ' files are read or created.
                 If Not File.Exists(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettings.xml") Then
                     If CanSave Then
-                        ' With no shared files yet, an administrator or manager creates them from
-                        ' the emptied tables. WriteSchema stores the column layout so the ReadXml
-                        ' calls can restore it. The read-back returns the same empty tables.
+                        ' With no shared files yet, an administrator or manager creates them, and
+                        ' their folder, from the emptied tables. WriteSchema stores the column layout
+                        ' so the ReadXml calls can restore it. The read-back returns the same empty tables.
+                        Directory.CreateDirectory(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators")
                         Me.odtTabsTableContacts.WriteXml(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettings.xml", XmlWriteMode.WriteSchema)
                         Me.odtTabsTableCompanies.WriteXml(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettingsCompany.xml", XmlWriteMode.WriteSchema)
                         Me.odtTabsTablegroups.WriteXml(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettingsGroups.xml", XmlWriteMode.WriteSchema)
