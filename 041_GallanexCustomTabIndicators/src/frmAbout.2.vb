@@ -106,11 +106,11 @@ Partial Public NotInheritable Class frmAbout
             ' both sides.
             CurrentDataRowGroup.Item("QryFilenames") = ";" & strQryString & ";"
             If (Not (odtTabsTablegroups Is Nothing)) Then
-                ' In shared mode the file goes to the Gallanex\TabIndicators subfolder only when
-                ' TabSettingsGroups.xml already exists directly in the shared folder. Otherwise it
+                ' In shared mode the file goes to the Gallanex\TabIndicators subfolder, where the
+                ' settings are read, when TabSettingsGroups.xml already exists there. Otherwise it
                 ' is created in the shared folder itself.
                 If Preferences.SharedPreferences = True Then
-                    If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\TabSettingsGroups.xml") = True Then
+                    If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettingsGroups.xml") = True Then
                         If CanSave = True Then
                             ' WriteSchema embeds the table schema in the file, so reading it back
                             ' restores the column types and not just strings.
@@ -212,9 +212,9 @@ Partial Public NotInheritable Class frmAbout
             CurrentDataRowOpportunity.Item("QryFilenames") = ";" & strQryString & ";"
             If Not (odtTabsTableOpportunities Is Nothing) Then
                 ' The shared-folder branch follows the same rule as for groups: the subfolder is
-                ' used only when the file exists in the shared root.
+                ' used when the file exists in it.
                 If Preferences.SharedPreferences = True Then
-                    If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\TabSettingsOpportunity.xml") = True Then
+                    If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettingsOpportunity.xml") = True Then
                         If CanSave = True Then
                             odtTabsTableOpportunities.WriteXml(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\TabSettingsOpportunity.xml", XmlWriteMode.WriteSchema)
                         End If

@@ -214,7 +214,7 @@ Partial Public NotInheritable Class frmAbout
     Private Sub WriteTabsTable(ByVal table As DataTable, ByVal fileName As String)
         If table Is Nothing Then Exit Sub
         If Preferences.SharedPreferences = True Then
-            If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\" & fileName) = True Then
+            If System.IO.File.Exists(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\" & fileName) = True Then
                 table.WriteXml(Preferences.PreferenceFolderShared & "\Gallanex\TabIndicators\" & fileName, XmlWriteMode.WriteSchema)
             Else
                 table.WriteXml(Preferences.PreferenceFolderShared & "\" & fileName, XmlWriteMode.WriteSchema)
