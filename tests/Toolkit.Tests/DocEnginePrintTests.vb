@@ -16,17 +16,29 @@ Public Class DocEnginePrintTests
     ''' <summary>A file that starts with its body tag shows the body (the whole file, tags and all, was shown).</summary>
     <Fact>
     Public Sub PreviewOfAFileStartingWithItsBodyShowsTheBody()
-        Using Preview As New frmHTMLPreview("<body>Dear Lee</body>", "Spring order", "lee@example.org")
-            Assert.Equal("Dear Lee", Shown(Preview))
-        End Using
+        ' The preview opens inside ACT!, whose application its fields read.
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
+        Try
+            Using Preview As New frmHTMLPreview("<body>Dear Lee</body>", "Spring order", "lee@example.org")
+                Assert.Equal("Dear Lee", Shown(Preview))
+            End Using
+        Finally
+            App.Close()
+        End Try
     End Sub
 
     ''' <summary>A file without its closing body tag shows the rest of its text (building the preview threw).</summary>
     <Fact>
     Public Sub PreviewOfAFileWithoutItsClosingBodyTagShowsTheRest()
-        Using Preview As New frmHTMLPreview("<html><body>Dear Lee", "Spring order", "lee@example.org")
-            Assert.Equal("Dear Lee", Shown(Preview))
-        End Using
+        ' The preview opens inside ACT!, whose application its fields read.
+        Dim App As Act.UI.ActApplication = DocEngineTests.LogOn()
+        Try
+            Using Preview As New frmHTMLPreview("<html><body>Dear Lee", "Spring order", "lee@example.org")
+                Assert.Equal("Dear Lee", Shown(Preview))
+            End Using
+        Finally
+            App.Close()
+        End Try
     End Sub
 
     ''' <summary>
